@@ -1,0 +1,2500 @@
+Partial Class FRM_FK03_MAC
+    Inherits System.Windows.Forms.Form
+
+    'メモ: 以下のプロシージャは Windows フォーム デザイナで必要です。
+    'Windows フォーム デザイナを使用して変更できます。  
+    'コード エディタを使って変更しないでください。
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        components = New System.ComponentModel.Container()
+        Dim TextCellType21 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
+        Dim TextCellType22 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
+        Dim TextCellType23 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
+        Dim TextCellType24 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
+        Dim TextCellType25 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
+        Dim TextCellType26 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
+        Dim TextCellType27 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
+        Dim TextCellType28 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
+        Dim TextCellType29 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
+        Dim TextCellType30 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FRM_FK03_MAC))
+        Me.tlpFoot = New System.Windows.Forms.TableLayoutPanel()
+        Me.btnDenpyo = New System.Windows.Forms.Button()
+        Me.btnAll = New System.Windows.Forms.Button()
+        Me.btnNone = New System.Windows.Forms.Button()
+        Me.btnSelect = New System.Windows.Forms.Button()
+        Me.btnCancel = New System.Windows.Forms.Button()
+        Me.pnlTitle = New System.Windows.Forms.Panel()
+        Me.Ani_ProgressRev1 = New MiteRio.Ani_ProgressRev()
+        Me.pnl1 = New System.Windows.Forms.Panel()
+        Me.grpKekka = New System.Windows.Forms.GroupBox()
+        Me.spd1 = New FarPoint.Win.Spread.FpSpread()
+        Me.spd1_Main = New FarPoint.Win.Spread.SheetView()
+        Me.btnSyousai = New System.Windows.Forms.Button()
+        Me.grpJoken2 = New System.Windows.Forms.GroupBox()
+        Me.pnlJoken2 = New System.Windows.Forms.Panel()
+        Me.Panel1 = New System.Windows.Forms.Panel()
+        Me.lblInpmanRm = New System.Windows.Forms.Label()
+        Me.Label27 = New System.Windows.Forms.Label()
+        Me.txtInpmanCd = New MiteRio.Ctl_GcCdBox(Me.components)
+        Me.pnlJoken2Line_10 = New System.Windows.Forms.Panel()
+        Me.Label23 = New System.Windows.Forms.Label()
+        Me.Label24 = New System.Windows.Forms.Label()
+        Me.txtBikou_Like = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.pnlJoken2Line_9 = New System.Windows.Forms.Panel()
+        Me.lblHinBnrNm6 = New System.Windows.Forms.Label()
+        Me.lblHinBnr4_Title = New System.Windows.Forms.Label()
+        Me.txtHinBnrCd5 = New MiteRio.Ctl_GcCdBox(Me.components)
+        Me.lblHinBnrNm5 = New System.Windows.Forms.Label()
+        Me.txtHinBnrCd6 = New MiteRio.Ctl_GcCdBox(Me.components)
+        Me.lblHinBnr5_Title = New System.Windows.Forms.Label()
+        Me.txtHinBnrCd4 = New MiteRio.Ctl_GcCdBox(Me.components)
+        Me.lblHinBnrNm4 = New System.Windows.Forms.Label()
+        Me.lblHinBnr6_Title = New System.Windows.Forms.Label()
+        Me.pnlJoken2Line_8 = New System.Windows.Forms.Panel()
+        Me.lblHinBnrNm3 = New System.Windows.Forms.Label()
+        Me.lblHinBnr1_Title = New System.Windows.Forms.Label()
+        Me.txtHinBnrCd2 = New MiteRio.Ctl_GcCdBox(Me.components)
+        Me.lblHinBnrNm2 = New System.Windows.Forms.Label()
+        Me.txtHinBnrCd3 = New MiteRio.Ctl_GcCdBox(Me.components)
+        Me.lblHinBnr2_Title = New System.Windows.Forms.Label()
+        Me.txtHinBnrCd1 = New MiteRio.Ctl_GcCdBox(Me.components)
+        Me.lblHinBnrNm1 = New System.Windows.Forms.Label()
+        Me.lblHinBnr3_Title = New System.Windows.Forms.Label()
+        Me.pnlJoken2Line_7 = New System.Windows.Forms.Panel()
+        Me.txtFinYmd_To = New MiteRio.Ctl_GcColorDate(Me.components)
+        Me.Label8 = New System.Windows.Forms.Label()
+        Me.txtNoukiYmd_To = New MiteRio.Ctl_GcColorDate(Me.components)
+        Me.Label10 = New System.Windows.Forms.Label()
+        Me.Label12 = New System.Windows.Forms.Label()
+        Me.txtNoukiYmd_Fr = New MiteRio.Ctl_GcColorDate(Me.components)
+        Me.Label4 = New System.Windows.Forms.Label()
+        Me.txtFinYmd_Fr = New MiteRio.Ctl_GcColorDate(Me.components)
+        Me.pnlJoken2Line_6 = New System.Windows.Forms.Panel()
+        Me.txtSunpou4_To = New MiteRio.Ctl_GcColorNum(Me.components)
+        Me.Label31 = New System.Windows.Forms.Label()
+        Me.txtSunpou4_Fr = New MiteRio.Ctl_GcColorNum(Me.components)
+        Me.Label32 = New System.Windows.Forms.Label()
+        Me.pnlJoken2Line_5 = New System.Windows.Forms.Panel()
+        Me.txtSunpou2_To = New MiteRio.Ctl_GcColorNum(Me.components)
+        Me.Label15 = New System.Windows.Forms.Label()
+        Me.txtSunpou2_Fr = New MiteRio.Ctl_GcColorNum(Me.components)
+        Me.Label30 = New System.Windows.Forms.Label()
+        Me.txtSunpou1_To = New MiteRio.Ctl_GcColorNum(Me.components)
+        Me.Label16 = New System.Windows.Forms.Label()
+        Me.txtSunpou1_Fr = New MiteRio.Ctl_GcColorNum(Me.components)
+        Me.Label17 = New System.Windows.Forms.Label()
+        Me.pnlJoken2Line_4 = New System.Windows.Forms.Panel()
+        Me.Label20 = New System.Windows.Forms.Label()
+        Me.txtHinNm_Like = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.Label21 = New System.Windows.Forms.Label()
+        Me.lblHinRm = New System.Windows.Forms.Label()
+        Me.txtHinCd = New MiteRio.Ctl_GcCdBox(Me.components)
+        Me.Label18 = New System.Windows.Forms.Label()
+        Me.pnlJoken2Line_3 = New System.Windows.Forms.Panel()
+        Me.txtKakousyucd = New MiteRio.Ctl_GcCdBox(Me.components)
+        Me.lblKakouSyuNm = New System.Windows.Forms.Label()
+        Me.Label13 = New System.Windows.Forms.Label()
+        Me.pnlJoken2Line_2 = New System.Windows.Forms.Panel()
+        Me.lblTanRm = New System.Windows.Forms.Label()
+        Me.txtTanCd = New MiteRio.Ctl_GcCdBox(Me.components)
+        Me.Label14 = New System.Windows.Forms.Label()
+        Me.lblBukaRm = New System.Windows.Forms.Label()
+        Me.txtBukaCd = New MiteRio.Ctl_GcCdBox(Me.components)
+        Me.Label11 = New System.Windows.Forms.Label()
+        Me.cboJigyou = New MiteRio.Ctl_GcColorCombo(Me.components)
+        Me.Label9 = New System.Windows.Forms.Label()
+        Me.pnlJoken2Line_1 = New System.Windows.Forms.Panel()
+        Me.lblNounyuRm = New System.Windows.Forms.Label()
+        Me.txtNounyuCd = New MiteRio.Ctl_GcCdBox(Me.components)
+        Me.lblNounyu_Title = New System.Windows.Forms.Label()
+        Me.grpJoken1 = New System.Windows.Forms.GroupBox()
+        Me.pnlJoken1 = New System.Windows.Forms.Panel()
+        Me.lblSrsrchTop = New System.Windows.Forms.Label()
+        Me.Label5 = New System.Windows.Forms.Label()
+        Me.pnlKakouFl = New System.Windows.Forms.Panel()
+        Me.radKakouFl_Any = New MiteRio.Ctl_ColorRadio()
+        Me.radKakouFl_Jisseki = New MiteRio.Ctl_ColorRadio()
+        Me.radKakouFl_Irai = New MiteRio.Ctl_ColorRadio()
+        Me.pnlLogData = New System.Windows.Forms.Panel()
+        Me.radLogData_Declude = New MiteRio.Ctl_ColorRadio()
+        Me.radLogData_Include = New MiteRio.Ctl_ColorRadio()
+        Me.lblLogData_Title = New System.Windows.Forms.Label()
+        Me.lblJyuNo_Title = New System.Windows.Forms.Label()
+        Me.txtJyuNo_To = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.lblJyuNo_Between = New System.Windows.Forms.Label()
+        Me.txtJyuNo_Fr = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.txtDenNo_To = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.Label7 = New System.Windows.Forms.Label()
+        Me.txtDenNo_Fr = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.pnlSortOrder = New System.Windows.Forms.Panel()
+        Me.radSortOrder_Asc = New MiteRio.Ctl_ColorRadio()
+        Me.radSortOrder_Desc = New MiteRio.Ctl_ColorRadio()
+        Me.pnlSortField = New System.Windows.Forms.Panel()
+        Me.radSortField_DenNo = New MiteRio.Ctl_ColorRadio()
+        Me.radSortField_DenYmd = New MiteRio.Ctl_ColorRadio()
+        Me.btnSearch = New System.Windows.Forms.Button()
+        Me.txtDenYmd_To = New MiteRio.Ctl_GcColorDate(Me.components)
+        Me.Label6 = New System.Windows.Forms.Label()
+        Me.txtDenYmd_Fr = New MiteRio.Ctl_GcColorDate(Me.components)
+        Me.Label3 = New System.Windows.Forms.Label()
+        Me.Label2 = New System.Windows.Forms.Label()
+        Me.lblSirskRm = New System.Windows.Forms.Label()
+        Me.txtSirskCd = New MiteRio.Ctl_GcCdBox(Me.components)
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.bgwKnsk = New System.ComponentModel.BackgroundWorker()
+        Me.bgwKick = New System.ComponentModel.BackgroundWorker()
+        Me.GcShortcut1 = New GrapeCity.Win.Editors.GcShortcut(Me.components)
+        Me.btnJokenInit = New System.Windows.Forms.Button()
+        Me.tlpFoot.SuspendLayout()
+        Me.pnlTitle.SuspendLayout()
+        Me.pnl1.SuspendLayout()
+        Me.grpKekka.SuspendLayout()
+        CType(Me.spd1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.spd1_Main, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.grpJoken2.SuspendLayout()
+        Me.pnlJoken2.SuspendLayout()
+        Me.Panel1.SuspendLayout()
+        CType(Me.txtInpmanCd, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.pnlJoken2Line_10.SuspendLayout()
+        CType(Me.txtBikou_Like, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.pnlJoken2Line_9.SuspendLayout()
+        CType(Me.txtHinBnrCd5, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtHinBnrCd6, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtHinBnrCd4, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.pnlJoken2Line_8.SuspendLayout()
+        CType(Me.txtHinBnrCd2, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtHinBnrCd3, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtHinBnrCd1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.pnlJoken2Line_7.SuspendLayout()
+        CType(Me.txtFinYmd_To, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtNoukiYmd_To, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtNoukiYmd_Fr, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtFinYmd_Fr, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.pnlJoken2Line_6.SuspendLayout()
+        CType(Me.txtSunpou4_To, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtSunpou4_Fr, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.pnlJoken2Line_5.SuspendLayout()
+        CType(Me.txtSunpou2_To, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtSunpou2_Fr, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtSunpou1_To, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtSunpou1_Fr, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.pnlJoken2Line_4.SuspendLayout()
+        CType(Me.txtHinNm_Like, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtHinCd, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.pnlJoken2Line_3.SuspendLayout()
+        CType(Me.txtKakousyucd, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.pnlJoken2Line_2.SuspendLayout()
+        CType(Me.txtTanCd, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtBukaCd, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.cboJigyou, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.pnlJoken2Line_1.SuspendLayout()
+        CType(Me.txtNounyuCd, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.grpJoken1.SuspendLayout()
+        Me.pnlJoken1.SuspendLayout()
+        Me.pnlKakouFl.SuspendLayout()
+        Me.pnlLogData.SuspendLayout()
+        CType(Me.txtJyuNo_To, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtJyuNo_Fr, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtDenNo_To, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtDenNo_Fr, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.pnlSortOrder.SuspendLayout()
+        Me.pnlSortField.SuspendLayout()
+        CType(Me.txtDenYmd_To, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtDenYmd_Fr, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtSirskCd, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'tlpFoot
+        '
+        Me.tlpFoot.BackColor = System.Drawing.Color.Transparent
+        Me.tlpFoot.ColumnCount = 7
+        Me.tlpFoot.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 124.0!))
+        Me.tlpFoot.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 24.0!))
+        Me.tlpFoot.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 124.0!))
+        Me.tlpFoot.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 124.0!))
+        Me.tlpFoot.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
+        Me.tlpFoot.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 124.0!))
+        Me.tlpFoot.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 124.0!))
+        Me.tlpFoot.Controls.Add(Me.btnDenpyo, 0, 0)
+        Me.tlpFoot.Controls.Add(Me.btnAll, 2, 0)
+        Me.tlpFoot.Controls.Add(Me.btnNone, 3, 0)
+        Me.tlpFoot.Controls.Add(Me.btnSelect, 5, 0)
+        Me.tlpFoot.Controls.Add(Me.btnCancel, 6, 0)
+        Me.tlpFoot.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.tlpFoot.Location = New System.Drawing.Point(0, 635)
+        Me.tlpFoot.Name = "tlpFoot"
+        Me.tlpFoot.RowCount = 1
+        Me.tlpFoot.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
+        Me.tlpFoot.Size = New System.Drawing.Size(784, 34)
+        Me.tlpFoot.TabIndex = 2
+        '
+        'btnDenpyo
+        '
+        Me.btnDenpyo.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.btnDenpyo.BackColor = System.Drawing.Color.FromArgb(CType(CType(51, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer))
+        Me.btnDenpyo.ForeColor = System.Drawing.Color.White
+        Me.btnDenpyo.Location = New System.Drawing.Point(3, 3)
+        Me.btnDenpyo.Name = "btnDenpyo"
+        Me.btnDenpyo.Size = New System.Drawing.Size(117, 27)
+        Me.btnDenpyo.TabIndex = 1
+        Me.btnDenpyo.Text = "伝票表示(F10)"
+        Me.btnDenpyo.UseVisualStyleBackColor = False
+        '
+        'btnAll
+        '
+        Me.btnAll.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.btnAll.BackColor = System.Drawing.Color.FromArgb(CType(CType(51, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer))
+        Me.btnAll.ForeColor = System.Drawing.Color.White
+        Me.btnAll.Location = New System.Drawing.Point(151, 3)
+        Me.btnAll.Name = "btnAll"
+        Me.btnAll.Size = New System.Drawing.Size(117, 27)
+        Me.btnAll.TabIndex = 2
+        Me.btnAll.Text = "全選択(Alt+A)"
+        Me.btnAll.UseVisualStyleBackColor = False
+        '
+        'btnNone
+        '
+        Me.btnNone.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.btnNone.BackColor = System.Drawing.Color.FromArgb(CType(CType(51, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer))
+        Me.btnNone.ForeColor = System.Drawing.Color.White
+        Me.btnNone.Location = New System.Drawing.Point(275, 3)
+        Me.btnNone.Name = "btnNone"
+        Me.btnNone.Size = New System.Drawing.Size(117, 27)
+        Me.btnNone.TabIndex = 3
+        Me.btnNone.Text = "全解除(Alt+C)"
+        Me.btnNone.UseVisualStyleBackColor = False
+        '
+        'btnSelect
+        '
+        Me.btnSelect.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.btnSelect.BackColor = System.Drawing.Color.FromArgb(CType(CType(51, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer))
+        Me.btnSelect.ForeColor = System.Drawing.Color.White
+        Me.btnSelect.Location = New System.Drawing.Point(539, 3)
+        Me.btnSelect.Name = "btnSelect"
+        Me.btnSelect.Size = New System.Drawing.Size(117, 27)
+        Me.btnSelect.TabIndex = 4
+        Me.btnSelect.Text = "選択(F5)"
+        Me.btnSelect.UseVisualStyleBackColor = False
+        '
+        'btnCancel
+        '
+        Me.btnCancel.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.btnCancel.BackColor = System.Drawing.Color.FromArgb(CType(CType(51, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer))
+        Me.btnCancel.ForeColor = System.Drawing.Color.White
+        Me.btnCancel.Location = New System.Drawing.Point(663, 3)
+        Me.btnCancel.Name = "btnCancel"
+        Me.btnCancel.Size = New System.Drawing.Size(117, 27)
+        Me.btnCancel.TabIndex = 5
+        Me.btnCancel.Text = "ｷｬﾝｾﾙ(Esc)"
+        Me.btnCancel.UseVisualStyleBackColor = False
+        '
+        'pnlTitle
+        '
+        Me.pnlTitle.BackColor = System.Drawing.Color.Transparent
+        Me.pnlTitle.Controls.Add(Me.Ani_ProgressRev1)
+        Me.pnlTitle.Dock = System.Windows.Forms.DockStyle.Top
+        Me.pnlTitle.Location = New System.Drawing.Point(0, 0)
+        Me.pnlTitle.Name = "pnlTitle"
+        Me.pnlTitle.Size = New System.Drawing.Size(784, 22)
+        Me.pnlTitle.TabIndex = 0
+        '
+        'Ani_ProgressRev1
+        '
+        Me.Ani_ProgressRev1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Ani_ProgressRev1.BackColor = System.Drawing.Color.Transparent
+        Me.Ani_ProgressRev1.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Ani_ProgressRev1.Location = New System.Drawing.Point(680, 4)
+        Me.Ani_ProgressRev1.Name = "Ani_ProgressRev1"
+        Me.Ani_ProgressRev1.Size = New System.Drawing.Size(100, 15)
+        Me.Ani_ProgressRev1.StepInterval = 100
+        Me.Ani_ProgressRev1.TabIndex = 2
+        Me.Ani_ProgressRev1.TopDotColor = System.Drawing.Color.OrangeRed
+        Me.Ani_ProgressRev1.Visible = False
+        '
+        'pnl1
+        '
+        Me.pnl1.Controls.Add(Me.grpKekka)
+        Me.pnl1.Controls.Add(Me.btnSyousai)
+        Me.pnl1.Controls.Add(Me.btnJokenInit)
+        Me.pnl1.Controls.Add(Me.grpJoken2)
+        Me.pnl1.Controls.Add(Me.grpJoken1)
+        Me.pnl1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.pnl1.Location = New System.Drawing.Point(0, 22)
+        Me.pnl1.Name = "pnl1"
+        Me.pnl1.Size = New System.Drawing.Size(784, 613)
+        Me.pnl1.TabIndex = 1
+        '
+        'grpKekka
+        '
+        Me.grpKekka.Controls.Add(Me.spd1)
+        Me.grpKekka.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.grpKekka.Location = New System.Drawing.Point(0, 377)
+        Me.grpKekka.Name = "grpKekka"
+        Me.grpKekka.Size = New System.Drawing.Size(784, 236)
+        Me.grpKekka.TabIndex = 4
+        Me.grpKekka.TabStop = False
+        Me.grpKekka.Text = "検索結果"
+        '
+        'spd1
+        '
+        Me.spd1.AccessibleDescription = "spd1, Main, Row 0, Column 0"
+        Me.spd1.AllowUserZoom = False
+        Me.spd1.AutoClipboard = False
+        Me.spd1.BackColor = System.Drawing.Color.LightSkyBlue
+        Me.spd1.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.spd1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.spd1.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.spd1.Location = New System.Drawing.Point(3, 16)
+        Me.spd1.Name = "spd1"
+        Me.spd1.RetainSelectionBlock = False
+        Me.spd1.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.spd1.SelectionBlockOptions = FarPoint.Win.Spread.SelectionBlockOptions.Columns
+        Me.spd1.Sheets.AddRange(New FarPoint.Win.Spread.SheetView() {Me.spd1_Main})
+        Me.spd1.Size = New System.Drawing.Size(778, 217)
+        Me.spd1.TabIndex = 17
+        Me.spd1.VisualStyles = FarPoint.Win.VisualStyles.Off
+        Me.spd1.SetViewportLeftColumn(0, 0, 3)
+        Me.spd1.SetActiveViewport(0, 0, -1)
+        '
+        'spd1_Main
+        '
+        Me.spd1_Main.Reset()
+        Me.spd1_Main.SheetName = "Main"
+        Me.spd1_Main.ReferenceStyle = FarPoint.Win.Spread.Model.ReferenceStyle.R1C1
+        Me.spd1_Main.ColumnCount = 51
+        Me.spd1_Main.RowCount = 50
+        Me.spd1_Main.ActiveSkin = New FarPoint.Win.Spread.SheetSkin("FKLineSkin", System.Drawing.SystemColors.AppWorkspace, System.Drawing.Color.White, System.Drawing.Color.Black, System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer)), FarPoint.Win.Spread.GridLines.Horizontal, System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer)), System.Drawing.Color.Empty, System.Drawing.Color.Black, System.Drawing.Color.Empty, System.Drawing.Color.FromArgb(CType(CType(204, Byte), Integer), CType(CType(51, Byte), Integer), CType(CType(51, Byte), Integer)), System.Drawing.Color.White, System.Drawing.Color.Empty, System.Drawing.Color.Empty, False, False, False, False, False, True, False, True, "HeaderDefault", "HeaderDefault", "HeaderDefault", "DataAreaDefault", "HeaderDefault")
+        Me.spd1_Main.Cells.Get(0, 0).Value = "□"
+        Me.spd1_Main.Cells.Get(0, 1).Value = "XXXXQXXXX"
+        Me.spd1_Main.Cells.Get(0, 2).Value = "ＫＫ"
+        Me.spd1_Main.Cells.Get(0, 3).Value = "9999/99/99"
+        Me.spd1_Main.Cells.Get(0, 4).Value = "ＫＫＫＫＫＫＫＫＫＫ"
+        Me.spd1_Main.Cells.Get(0, 5).Value = "XXXXQXXXX"
+        Me.spd1_Main.Cells.Get(0, 6).Value = "123456789X1234"
+        Me.spd1_Main.Cells.Get(0, 7).Value = "ＫＫＫＫＱＫＫＫＫＱ"
+        Me.spd1_Main.Cells.Get(0, 8).Value = "ＫＫＫＫＱＫＫＫＫＱＫＫＫＫＱＫＫＫＫＱ"
+        Me.spd1_Main.Cells.Get(0, 9).Value = "ＫＫＫＫＱ"
+        Me.spd1_Main.Cells.Get(0, 10).Value = "ＫＫＫＫＱ"
+        Me.spd1_Main.ColumnFooter.Columns.Default.VisualStyles = FarPoint.Win.VisualStyles.Auto
+        Me.spd1_Main.ColumnFooter.DefaultStyle.BackColor = System.Drawing.Color.Empty
+        Me.spd1_Main.ColumnFooter.DefaultStyle.ForeColor = System.Drawing.Color.Empty
+        Me.spd1_Main.ColumnFooter.DefaultStyle.Locked = False
+        Me.spd1_Main.ColumnFooter.DefaultStyle.Parent = "HeaderDefault"
+        Me.spd1_Main.ColumnFooter.DefaultStyle.VisualStyles = FarPoint.Win.VisualStyles.Auto
+        Me.spd1_Main.ColumnFooter.HorizontalGridLine = New FarPoint.Win.Spread.GridLine(FarPoint.Win.Spread.GridLineType.Lowered, System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer)))
+        Me.spd1_Main.ColumnFooter.Rows.Default.VisualStyles = FarPoint.Win.VisualStyles.Auto
+        Me.spd1_Main.ColumnFooter.VerticalGridLine = New FarPoint.Win.Spread.GridLine(FarPoint.Win.Spread.GridLineType.Lowered, System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer)))
+        Me.spd1_Main.ColumnFooterSheetCornerHorizontalGridLine = New FarPoint.Win.Spread.GridLine(FarPoint.Win.Spread.GridLineType.Lowered, System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer)))
+        Me.spd1_Main.ColumnFooterSheetCornerStyle.BackColor = System.Drawing.Color.Empty
+        Me.spd1_Main.ColumnFooterSheetCornerStyle.ForeColor = System.Drawing.Color.Empty
+        Me.spd1_Main.ColumnFooterSheetCornerStyle.Locked = False
+        Me.spd1_Main.ColumnFooterSheetCornerStyle.Parent = "HeaderDefault"
+        Me.spd1_Main.ColumnFooterSheetCornerStyle.VisualStyles = FarPoint.Win.VisualStyles.Auto
+        Me.spd1_Main.ColumnFooterSheetCornerVerticalGridLine = New FarPoint.Win.Spread.GridLine(FarPoint.Win.Spread.GridLineType.Lowered, System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer)))
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 0).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 0).Value = "削除"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 0).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 1).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 1).Value = "伝票No"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 1).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 2).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 2).Value = "加工区分"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 2).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 3).Value = "伝票日付"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 4).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 4).Value = "加工種別"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 4).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 5).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 5).Value = "受注No"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 5).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 6).Value = "加工先ｺｰﾄﾞ"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 7).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 7).Value = "加工先名１"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 7).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 8).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 8).Value = "納入先名１"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 8).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 9).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 9).Value = "担当者略名"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 9).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 10).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 10).Value = "入力者略名"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 10).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Columns.Default.VisualStyles = FarPoint.Win.VisualStyles.Off
+        Me.spd1_Main.ColumnHeader.DefaultStyle.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.spd1_Main.ColumnHeader.DefaultStyle.ForeColor = System.Drawing.Color.Black
+        Me.spd1_Main.ColumnHeader.DefaultStyle.Locked = False
+        Me.spd1_Main.ColumnHeader.DefaultStyle.Parent = "HeaderDefault"
+        Me.spd1_Main.ColumnHeader.DefaultStyle.VisualStyles = FarPoint.Win.VisualStyles.Off
+        Me.spd1_Main.ColumnHeader.HorizontalGridLine = New FarPoint.Win.Spread.GridLine(FarPoint.Win.Spread.GridLineType.Lowered, System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer)))
+        Me.spd1_Main.ColumnHeader.Rows.Default.VisualStyles = FarPoint.Win.VisualStyles.Off
+        Me.spd1_Main.ColumnHeader.Rows.Get(0).Height = 21.0!
+        Me.spd1_Main.ColumnHeader.VerticalGridLine = New FarPoint.Win.Spread.GridLine(FarPoint.Win.Spread.GridLineType.Lowered, System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer)))
+        Me.spd1_Main.Columns.Get(0).CellType = TextCellType21
+        Me.spd1_Main.Columns.Get(0).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.Columns.Get(0).Label = "削除"
+        Me.spd1_Main.Columns.Get(0).Locked = True
+        Me.spd1_Main.Columns.Get(0).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.Columns.Get(0).Width = 45.0!
+        Me.spd1_Main.Columns.Get(1).CellType = TextCellType22
+        Me.spd1_Main.Columns.Get(1).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Right
+        Me.spd1_Main.Columns.Get(1).Label = "伝票No"
+        Me.spd1_Main.Columns.Get(1).Locked = True
+        Me.spd1_Main.Columns.Get(1).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.Columns.Get(1).Width = 75.0!
+        Me.spd1_Main.Columns.Get(2).CellType = TextCellType23
+        Me.spd1_Main.Columns.Get(2).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.Columns.Get(2).Label = "加工区分"
+        Me.spd1_Main.Columns.Get(2).Locked = True
+        Me.spd1_Main.Columns.Get(2).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.Columns.Get(2).Width = 68.0!
+        Me.spd1_Main.Columns.Get(3).Label = "伝票日付"
+        Me.spd1_Main.Columns.Get(3).Width = 90.0!
+        Me.spd1_Main.Columns.Get(4).CellType = TextCellType24
+        Me.spd1_Main.Columns.Get(4).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Left
+        Me.spd1_Main.Columns.Get(4).Label = "加工種別"
+        Me.spd1_Main.Columns.Get(4).Locked = True
+        Me.spd1_Main.Columns.Get(4).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.Columns.Get(4).Width = 139.0!
+        Me.spd1_Main.Columns.Get(5).CellType = TextCellType25
+        Me.spd1_Main.Columns.Get(5).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Right
+        Me.spd1_Main.Columns.Get(5).Label = "受注No"
+        Me.spd1_Main.Columns.Get(5).Locked = True
+        Me.spd1_Main.Columns.Get(5).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.Columns.Get(5).Width = 96.0!
+        Me.spd1_Main.Columns.Get(6).CellType = TextCellType26
+        Me.spd1_Main.Columns.Get(6).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Left
+        Me.spd1_Main.Columns.Get(6).Label = "加工先ｺｰﾄﾞ"
+        Me.spd1_Main.Columns.Get(6).Locked = True
+        Me.spd1_Main.Columns.Get(6).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.Columns.Get(6).Width = 100.0!
+        Me.spd1_Main.Columns.Get(7).CellType = TextCellType27
+        Me.spd1_Main.Columns.Get(7).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Left
+        Me.spd1_Main.Columns.Get(7).Label = "加工先名１"
+        Me.spd1_Main.Columns.Get(7).Locked = True
+        Me.spd1_Main.Columns.Get(7).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.Columns.Get(7).Width = 231.0!
+        Me.spd1_Main.Columns.Get(8).CellType = TextCellType28
+        Me.spd1_Main.Columns.Get(8).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Left
+        Me.spd1_Main.Columns.Get(8).Label = "納入先名１"
+        Me.spd1_Main.Columns.Get(8).Locked = True
+        Me.spd1_Main.Columns.Get(8).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.Columns.Get(8).Width = 251.0!
+        Me.spd1_Main.Columns.Get(9).CellType = TextCellType29
+        Me.spd1_Main.Columns.Get(9).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Left
+        Me.spd1_Main.Columns.Get(9).Label = "担当者略名"
+        Me.spd1_Main.Columns.Get(9).Locked = True
+        Me.spd1_Main.Columns.Get(9).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.Columns.Get(9).Width = 85.0!
+        Me.spd1_Main.Columns.Get(10).CellType = TextCellType30
+        Me.spd1_Main.Columns.Get(10).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Left
+        Me.spd1_Main.Columns.Get(10).Label = "入力者略名"
+        Me.spd1_Main.Columns.Get(10).Locked = True
+        Me.spd1_Main.Columns.Get(10).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.Columns.Get(10).Width = 85.0!
+        Me.spd1_Main.Columns.Get(11).Locked = True
+        Me.spd1_Main.Columns.Get(12).Locked = True
+        Me.spd1_Main.DefaultStyle.BackColor = System.Drawing.Color.White
+        Me.spd1_Main.DefaultStyle.ForeColor = System.Drawing.Color.Black
+        Me.spd1_Main.DefaultStyle.Locked = False
+        Me.spd1_Main.DefaultStyle.Parent = "DataAreaDefault"
+        Me.spd1_Main.FilterBar.DefaultStyle.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.spd1_Main.FilterBar.DefaultStyle.ForeColor = System.Drawing.Color.Black
+        Me.spd1_Main.FilterBar.DefaultStyle.Locked = False
+        Me.spd1_Main.FilterBar.DefaultStyle.Parent = "FilterBarDefault"
+        Me.spd1_Main.FilterBar.DefaultStyle.VisualStyles = FarPoint.Win.VisualStyles.Off
+        Me.spd1_Main.FilterBar.HorizontalGridLine = New FarPoint.Win.Spread.GridLine(FarPoint.Win.Spread.GridLineType.Lowered, System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer)))
+        Me.spd1_Main.FilterBar.VerticalGridLine = New FarPoint.Win.Spread.GridLine(FarPoint.Win.Spread.GridLineType.Lowered, System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer)))
+        Me.spd1_Main.FilterBarHeaderHorizontalGridLine = New FarPoint.Win.Spread.GridLine(FarPoint.Win.Spread.GridLineType.Lowered, System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer)))
+        Me.spd1_Main.FilterBarHeaderStyle.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.spd1_Main.FilterBarHeaderStyle.ForeColor = System.Drawing.Color.Empty
+        Me.spd1_Main.FilterBarHeaderStyle.Locked = False
+        Me.spd1_Main.FilterBarHeaderStyle.Parent = "RowHeaderDefault"
+        Me.spd1_Main.FilterBarHeaderStyle.VisualStyles = FarPoint.Win.VisualStyles.Off
+        Me.spd1_Main.FilterBarHeaderVerticalGridLine = New FarPoint.Win.Spread.GridLine(FarPoint.Win.Spread.GridLineType.Lowered, System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer)))
+        Me.spd1_Main.FrozenColumnCount = 3
+        Me.spd1_Main.GrayAreaBackColor = System.Drawing.SystemColors.AppWorkspace
+        Me.spd1_Main.HorizontalGridLine = New FarPoint.Win.Spread.GridLine(FarPoint.Win.Spread.GridLineType.Flat, System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer)))
+        Me.spd1_Main.OperationMode = FarPoint.Win.Spread.OperationMode.RowMode
+        Me.spd1_Main.Protect = True
+        Me.spd1_Main.RowHeader.Cells.Get(2, 0).Value = "3"
+        Me.spd1_Main.RowHeader.Columns.Default.Resizable = False
+        Me.spd1_Main.RowHeader.Columns.Default.VisualStyles = FarPoint.Win.VisualStyles.Off
+        Me.spd1_Main.RowHeader.DefaultStyle.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.spd1_Main.RowHeader.DefaultStyle.ForeColor = System.Drawing.Color.Black
+        Me.spd1_Main.RowHeader.DefaultStyle.Locked = False
+        Me.spd1_Main.RowHeader.DefaultStyle.Parent = "HeaderDefault"
+        Me.spd1_Main.RowHeader.DefaultStyle.VisualStyles = FarPoint.Win.VisualStyles.Off
+        Me.spd1_Main.RowHeader.HorizontalGridLine = New FarPoint.Win.Spread.GridLine(FarPoint.Win.Spread.GridLineType.Lowered, System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer)))
+        Me.spd1_Main.RowHeader.Rows.Default.Resizable = False
+        Me.spd1_Main.RowHeader.Rows.Default.VisualStyles = FarPoint.Win.VisualStyles.Off
+        Me.spd1_Main.RowHeader.VerticalGridLine = New FarPoint.Win.Spread.GridLine(FarPoint.Win.Spread.GridLineType.Lowered, System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer)))
+        Me.spd1_Main.Rows.Default.Height = 21.0!
+        Me.spd1_Main.Rows.Default.Resizable = False
+        Me.spd1_Main.SelectionBackColor = System.Drawing.Color.FromArgb(CType(CType(204, Byte), Integer), CType(CType(51, Byte), Integer), CType(CType(51, Byte), Integer))
+        Me.spd1_Main.SelectionForeColor = System.Drawing.Color.White
+        Me.spd1_Main.SheetCornerHorizontalGridLine = New FarPoint.Win.Spread.GridLine(FarPoint.Win.Spread.GridLineType.Lowered, System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer)))
+        Me.spd1_Main.SheetCornerStyle.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.spd1_Main.SheetCornerStyle.ForeColor = System.Drawing.Color.Black
+        Me.spd1_Main.SheetCornerStyle.Locked = False
+        Me.spd1_Main.SheetCornerStyle.Parent = "HeaderDefault"
+        Me.spd1_Main.SheetCornerStyle.VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.SheetCornerStyle.VisualStyles = FarPoint.Win.VisualStyles.Off
+        Me.spd1_Main.SheetCornerVerticalGridLine = New FarPoint.Win.Spread.GridLine(FarPoint.Win.Spread.GridLineType.Lowered, System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer)))
+        Me.spd1_Main.VerticalGridLine = New FarPoint.Win.Spread.GridLine(FarPoint.Win.Spread.GridLineType.None)
+        '
+        'btnSyousai
+        '
+        Me.btnSyousai.BackColor = System.Drawing.Color.FromArgb(CType(CType(51, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer))
+        Me.btnSyousai.ForeColor = System.Drawing.Color.White
+        Me.btnSyousai.Location = New System.Drawing.Point(67, 117)
+        Me.btnSyousai.Name = "btnSyousai"
+        Me.btnSyousai.Size = New System.Drawing.Size(61, 22)
+        Me.btnSyousai.TabIndex = 2
+        Me.btnSyousai.Text = "－(F8)"
+        Me.btnSyousai.UseVisualStyleBackColor = False
+        '
+        'grpJoken2
+        '
+        Me.grpJoken2.BackColor = System.Drawing.Color.Transparent
+        Me.grpJoken2.Controls.Add(Me.pnlJoken2)
+        Me.grpJoken2.Dock = System.Windows.Forms.DockStyle.Top
+        Me.grpJoken2.Location = New System.Drawing.Point(0, 124)
+        Me.grpJoken2.Name = "grpJoken2"
+        Me.grpJoken2.Size = New System.Drawing.Size(784, 253)
+        Me.grpJoken2.TabIndex = 3
+        Me.grpJoken2.TabStop = False
+        Me.grpJoken2.Text = "詳細条件"
+        '
+        'pnlJoken2
+        '
+        Me.pnlJoken2.Controls.Add(Me.Panel1)
+        Me.pnlJoken2.Controls.Add(Me.pnlJoken2Line_10)
+        Me.pnlJoken2.Controls.Add(Me.pnlJoken2Line_9)
+        Me.pnlJoken2.Controls.Add(Me.pnlJoken2Line_8)
+        Me.pnlJoken2.Controls.Add(Me.pnlJoken2Line_7)
+        Me.pnlJoken2.Controls.Add(Me.pnlJoken2Line_6)
+        Me.pnlJoken2.Controls.Add(Me.pnlJoken2Line_5)
+        Me.pnlJoken2.Controls.Add(Me.pnlJoken2Line_4)
+        Me.pnlJoken2.Controls.Add(Me.pnlJoken2Line_3)
+        Me.pnlJoken2.Controls.Add(Me.pnlJoken2Line_2)
+        Me.pnlJoken2.Controls.Add(Me.pnlJoken2Line_1)
+        Me.pnlJoken2.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.pnlJoken2.Location = New System.Drawing.Point(3, 16)
+        Me.pnlJoken2.Name = "pnlJoken2"
+        Me.pnlJoken2.Size = New System.Drawing.Size(778, 234)
+        Me.pnlJoken2.TabIndex = 0
+        '
+        'Panel1
+        '
+        Me.Panel1.Controls.Add(Me.lblInpmanRm)
+        Me.Panel1.Controls.Add(Me.Label27)
+        Me.Panel1.Controls.Add(Me.txtInpmanCd)
+        Me.Panel1.Dock = System.Windows.Forms.DockStyle.Top
+        Me.Panel1.Location = New System.Drawing.Point(0, 210)
+        Me.Panel1.Name = "Panel1"
+        Me.Panel1.Size = New System.Drawing.Size(778, 21)
+        Me.Panel1.TabIndex = 11
+        '
+        'lblInpmanRm
+        '
+        Me.lblInpmanRm.BackColor = System.Drawing.Color.Transparent
+        Me.lblInpmanRm.ForeColor = System.Drawing.Color.Black
+        Me.lblInpmanRm.Location = New System.Drawing.Point(140, 1)
+        Me.lblInpmanRm.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblInpmanRm.Name = "lblInpmanRm"
+        Me.lblInpmanRm.Size = New System.Drawing.Size(80, 19)
+        Me.lblInpmanRm.TabIndex = 87
+        Me.lblInpmanRm.Text = "ＫＫＫＫＱ"
+        Me.lblInpmanRm.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label27
+        '
+        Me.Label27.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.Label27.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label27.ForeColor = System.Drawing.Color.Black
+        Me.Label27.Location = New System.Drawing.Point(6, 1)
+        Me.Label27.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.Label27.Name = "Label27"
+        Me.Label27.Size = New System.Drawing.Size(80, 19)
+        Me.Label27.TabIndex = 85
+        Me.Label27.Text = "入力者"
+        Me.Label27.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'txtInpmanCd
+        '
+        Me.txtInpmanCd.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtInpmanCd.AllowSpace = GrapeCity.Win.Editors.AllowSpace.None
+        Me.txtInpmanCd.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtInpmanCd.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtInpmanCd.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtInpmanCd.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd
+        Me.txtInpmanCd.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup
+        Me.txtInpmanCd.Format = "Aa9#"
+        Me.txtInpmanCd.HighlightText = True
+        Me.txtInpmanCd.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtInpmanCd.Location = New System.Drawing.Point(86, 1)
+        Me.txtInpmanCd.MaxLength = 4
+        Me.txtInpmanCd.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte
+        Me.txtInpmanCd.Name = "txtInpmanCd"
+        Me.txtInpmanCd.orgInvalidCdClear = True
+        Me.txtInpmanCd.orgLabelNm1 = Nothing
+        Me.txtInpmanCd.orgLabelNm2 = Nothing
+        Me.txtInpmanCd.orgLabelRm = Me.lblInpmanRm
+        Me.txtInpmanCd.orgNeedHinKouseihinFl = FK02.FK02Hin_KanseihinParam.All
+        Me.txtInpmanCd.orgNeedHinKouseihinFlLock = FK02.FK02Hin_KanseihinParam.All
+        Me.txtInpmanCd.orgNeedHinLotFl = FK02.FK02Hin_LotFlParam.All
+        Me.txtInpmanCd.orgNeedHinLotLock = FK02.FK02Hin_LotFlParam.All
+        Me.txtInpmanCd.orgNeedKeyDownSansyo = True
+        Me.txtInpmanCd.orgNeedValidCheck = True
+        Me.txtInpmanCd.orgNeedZaikoYou = False
+        Me.txtInpmanCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
+        Me.txtInpmanCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Tanto
+        Me.txtInpmanCd.Size = New System.Drawing.Size(54, 19)
+        Me.txtInpmanCd.TabIndex = 7
+        Me.txtInpmanCd.Text = "XX"
+        '
+        'pnlJoken2Line_10
+        '
+        Me.pnlJoken2Line_10.Controls.Add(Me.Label23)
+        Me.pnlJoken2Line_10.Controls.Add(Me.Label24)
+        Me.pnlJoken2Line_10.Controls.Add(Me.txtBikou_Like)
+        Me.pnlJoken2Line_10.Dock = System.Windows.Forms.DockStyle.Top
+        Me.pnlJoken2Line_10.Location = New System.Drawing.Point(0, 189)
+        Me.pnlJoken2Line_10.Name = "pnlJoken2Line_10"
+        Me.pnlJoken2Line_10.Size = New System.Drawing.Size(778, 21)
+        Me.pnlJoken2Line_10.TabIndex = 10
+        '
+        'Label23
+        '
+        Me.Label23.BackColor = System.Drawing.Color.Transparent
+        Me.Label23.ForeColor = System.Drawing.Color.Black
+        Me.Label23.Location = New System.Drawing.Point(236, 1)
+        Me.Label23.Name = "Label23"
+        Me.Label23.Size = New System.Drawing.Size(49, 19)
+        Me.Label23.TabIndex = 84
+        Me.Label23.Text = "を含む"
+        Me.Label23.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label24
+        '
+        Me.Label24.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.Label24.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label24.ForeColor = System.Drawing.Color.Black
+        Me.Label24.Location = New System.Drawing.Point(6, 1)
+        Me.Label24.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.Label24.Name = "Label24"
+        Me.Label24.Size = New System.Drawing.Size(80, 19)
+        Me.Label24.TabIndex = 82
+        Me.Label24.Text = "備考"
+        Me.Label24.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'txtBikou_Like
+        '
+        Me.txtBikou_Like.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtBikou_Like.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.Cut
+        Me.txtBikou_Like.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtBikou_Like.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtBikou_Like.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtBikou_Like.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd
+        Me.txtBikou_Like.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup
+        Me.txtBikou_Like.HighlightText = True
+        Me.txtBikou_Like.ImeMode = System.Windows.Forms.ImeMode.Hiragana
+        Me.txtBikou_Like.Location = New System.Drawing.Point(86, 1)
+        Me.txtBikou_Like.MaxLength = 20
+        Me.txtBikou_Like.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte
+        Me.txtBikou_Like.Name = "txtBikou_Like"
+        Me.txtBikou_Like.Size = New System.Drawing.Size(150, 19)
+        Me.txtBikou_Like.TabIndex = 6
+        Me.txtBikou_Like.Text = "ＫＫＫＫＱＫＫＫＫＱ"
+        '
+        'pnlJoken2Line_9
+        '
+        Me.pnlJoken2Line_9.Controls.Add(Me.lblHinBnrNm6)
+        Me.pnlJoken2Line_9.Controls.Add(Me.lblHinBnr4_Title)
+        Me.pnlJoken2Line_9.Controls.Add(Me.txtHinBnrCd5)
+        Me.pnlJoken2Line_9.Controls.Add(Me.txtHinBnrCd6)
+        Me.pnlJoken2Line_9.Controls.Add(Me.lblHinBnr5_Title)
+        Me.pnlJoken2Line_9.Controls.Add(Me.txtHinBnrCd4)
+        Me.pnlJoken2Line_9.Controls.Add(Me.lblHinBnrNm5)
+        Me.pnlJoken2Line_9.Controls.Add(Me.lblHinBnr6_Title)
+        Me.pnlJoken2Line_9.Controls.Add(Me.lblHinBnrNm4)
+        Me.pnlJoken2Line_9.Dock = System.Windows.Forms.DockStyle.Top
+        Me.pnlJoken2Line_9.Location = New System.Drawing.Point(0, 168)
+        Me.pnlJoken2Line_9.Name = "pnlJoken2Line_9"
+        Me.pnlJoken2Line_9.Size = New System.Drawing.Size(778, 21)
+        Me.pnlJoken2Line_9.TabIndex = 9
+        '
+        'lblHinBnrNm6
+        '
+        Me.lblHinBnrNm6.AutoEllipsis = True
+        Me.lblHinBnrNm6.BackColor = System.Drawing.Color.Transparent
+        Me.lblHinBnrNm6.ForeColor = System.Drawing.Color.Black
+        Me.lblHinBnrNm6.Location = New System.Drawing.Point(654, 1)
+        Me.lblHinBnrNm6.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblHinBnrNm6.Name = "lblHinBnrNm6"
+        Me.lblHinBnrNm6.Size = New System.Drawing.Size(110, 19)
+        Me.lblHinBnrNm6.TabIndex = 95
+        Me.lblHinBnrNm6.Text = "ＫＫＫＫＱＫＫ"
+        Me.lblHinBnrNm6.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'lblHinBnr4_Title
+        '
+        Me.lblHinBnr4_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblHinBnr4_Title.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.lblHinBnr4_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblHinBnr4_Title.Location = New System.Drawing.Point(6, 1)
+        Me.lblHinBnr4_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblHinBnr4_Title.Name = "lblHinBnr4_Title"
+        Me.lblHinBnr4_Title.Size = New System.Drawing.Size(80, 19)
+        Me.lblHinBnr4_Title.TabIndex = 87
+        Me.lblHinBnr4_Title.Text = "商品分類４"
+        Me.lblHinBnr4_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'txtHinBnrCd5
+        '
+        Me.txtHinBnrCd5.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtHinBnrCd5.AllowSpace = GrapeCity.Win.Editors.AllowSpace.None
+        Me.txtHinBnrCd5.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtHinBnrCd5.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtHinBnrCd5.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtHinBnrCd5.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd
+        Me.txtHinBnrCd5.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup
+        Me.txtHinBnrCd5.Format = "Aa9#"
+        Me.txtHinBnrCd5.HighlightText = True
+        Me.txtHinBnrCd5.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtHinBnrCd5.Location = New System.Drawing.Point(340, 1)
+        Me.txtHinBnrCd5.MaxLength = 4
+        Me.txtHinBnrCd5.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte
+        Me.txtHinBnrCd5.Name = "txtHinBnrCd5"
+        Me.txtHinBnrCd5.orgInvalidCdClear = True
+        Me.txtHinBnrCd5.orgLabelNm1 = Nothing
+        Me.txtHinBnrCd5.orgLabelNm2 = Nothing
+        Me.txtHinBnrCd5.orgLabelRm = Me.lblHinBnrNm5
+        Me.txtHinBnrCd5.orgNeedHinKouseihinFl = FK02.FK02Hin_KanseihinParam.All
+        Me.txtHinBnrCd5.orgNeedHinKouseihinFlLock = FK02.FK02Hin_KanseihinParam.All
+        Me.txtHinBnrCd5.orgNeedHinLotFl = FK02.FK02Hin_LotFlParam.All
+        Me.txtHinBnrCd5.orgNeedHinLotLock = FK02.FK02Hin_LotFlParam.All
+        Me.txtHinBnrCd5.orgNeedKeyDownSansyo = True
+        Me.txtHinBnrCd5.orgNeedValidCheck = True
+        Me.txtHinBnrCd5.orgNeedZaikoYou = False
+        Me.txtHinBnrCd5.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
+        Me.txtHinBnrCd5.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.HinBnr5
+        Me.txtHinBnrCd5.Size = New System.Drawing.Size(54, 19)
+        Me.txtHinBnrCd5.TabIndex = 4
+        Me.txtHinBnrCd5.Text = "XXXX"
+        '
+        'lblHinBnrNm5
+        '
+        Me.lblHinBnrNm5.AutoEllipsis = True
+        Me.lblHinBnrNm5.BackColor = System.Drawing.Color.Transparent
+        Me.lblHinBnrNm5.ForeColor = System.Drawing.Color.Black
+        Me.lblHinBnrNm5.Location = New System.Drawing.Point(394, 1)
+        Me.lblHinBnrNm5.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblHinBnrNm5.Name = "lblHinBnrNm5"
+        Me.lblHinBnrNm5.Size = New System.Drawing.Size(110, 19)
+        Me.lblHinBnrNm5.TabIndex = 92
+        Me.lblHinBnrNm5.Text = "ＫＫＫＫＱＫＫ"
+        Me.lblHinBnrNm5.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'txtHinBnrCd6
+        '
+        Me.txtHinBnrCd6.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtHinBnrCd6.AllowSpace = GrapeCity.Win.Editors.AllowSpace.None
+        Me.txtHinBnrCd6.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtHinBnrCd6.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtHinBnrCd6.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtHinBnrCd6.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd
+        Me.txtHinBnrCd6.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup
+        Me.txtHinBnrCd6.Format = "Aa9#"
+        Me.txtHinBnrCd6.HighlightText = True
+        Me.txtHinBnrCd6.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtHinBnrCd6.Location = New System.Drawing.Point(600, 1)
+        Me.txtHinBnrCd6.MaxLength = 4
+        Me.txtHinBnrCd6.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte
+        Me.txtHinBnrCd6.Name = "txtHinBnrCd6"
+        Me.txtHinBnrCd6.orgInvalidCdClear = True
+        Me.txtHinBnrCd6.orgLabelNm1 = Nothing
+        Me.txtHinBnrCd6.orgLabelNm2 = Nothing
+        Me.txtHinBnrCd6.orgLabelRm = Me.lblHinBnrNm6
+        Me.txtHinBnrCd6.orgNeedHinKouseihinFl = FK02.FK02Hin_KanseihinParam.All
+        Me.txtHinBnrCd6.orgNeedHinKouseihinFlLock = FK02.FK02Hin_KanseihinParam.All
+        Me.txtHinBnrCd6.orgNeedHinLotFl = FK02.FK02Hin_LotFlParam.All
+        Me.txtHinBnrCd6.orgNeedHinLotLock = FK02.FK02Hin_LotFlParam.All
+        Me.txtHinBnrCd6.orgNeedKeyDownSansyo = True
+        Me.txtHinBnrCd6.orgNeedValidCheck = True
+        Me.txtHinBnrCd6.orgNeedZaikoYou = False
+        Me.txtHinBnrCd6.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
+        Me.txtHinBnrCd6.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.HinBnr6
+        Me.txtHinBnrCd6.Size = New System.Drawing.Size(54, 19)
+        Me.txtHinBnrCd6.TabIndex = 5
+        Me.txtHinBnrCd6.Text = "XXXX"
+        '
+        'lblHinBnr5_Title
+        '
+        Me.lblHinBnr5_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblHinBnr5_Title.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.lblHinBnr5_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblHinBnr5_Title.Location = New System.Drawing.Point(260, 1)
+        Me.lblHinBnr5_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblHinBnr5_Title.Name = "lblHinBnr5_Title"
+        Me.lblHinBnr5_Title.Size = New System.Drawing.Size(80, 19)
+        Me.lblHinBnr5_Title.TabIndex = 90
+        Me.lblHinBnr5_Title.Text = "商品分類５"
+        Me.lblHinBnr5_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'txtHinBnrCd4
+        '
+        Me.txtHinBnrCd4.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtHinBnrCd4.AllowSpace = GrapeCity.Win.Editors.AllowSpace.None
+        Me.txtHinBnrCd4.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtHinBnrCd4.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtHinBnrCd4.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtHinBnrCd4.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd
+        Me.txtHinBnrCd4.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup
+        Me.txtHinBnrCd4.Format = "Aa9#"
+        Me.txtHinBnrCd4.HighlightText = True
+        Me.txtHinBnrCd4.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtHinBnrCd4.Location = New System.Drawing.Point(86, 1)
+        Me.txtHinBnrCd4.MaxLength = 4
+        Me.txtHinBnrCd4.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte
+        Me.txtHinBnrCd4.Name = "txtHinBnrCd4"
+        Me.txtHinBnrCd4.orgInvalidCdClear = True
+        Me.txtHinBnrCd4.orgLabelNm1 = Nothing
+        Me.txtHinBnrCd4.orgLabelNm2 = Nothing
+        Me.txtHinBnrCd4.orgLabelRm = Me.lblHinBnrNm4
+        Me.txtHinBnrCd4.orgNeedHinKouseihinFl = FK02.FK02Hin_KanseihinParam.All
+        Me.txtHinBnrCd4.orgNeedHinKouseihinFlLock = FK02.FK02Hin_KanseihinParam.All
+        Me.txtHinBnrCd4.orgNeedHinLotFl = FK02.FK02Hin_LotFlParam.All
+        Me.txtHinBnrCd4.orgNeedHinLotLock = FK02.FK02Hin_LotFlParam.All
+        Me.txtHinBnrCd4.orgNeedKeyDownSansyo = True
+        Me.txtHinBnrCd4.orgNeedValidCheck = True
+        Me.txtHinBnrCd4.orgNeedZaikoYou = False
+        Me.txtHinBnrCd4.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
+        Me.txtHinBnrCd4.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.HinBnr4
+        Me.txtHinBnrCd4.Size = New System.Drawing.Size(54, 19)
+        Me.txtHinBnrCd4.TabIndex = 3
+        Me.txtHinBnrCd4.Text = "XXXX"
+        '
+        'lblHinBnrNm4
+        '
+        Me.lblHinBnrNm4.AutoEllipsis = True
+        Me.lblHinBnrNm4.BackColor = System.Drawing.Color.Transparent
+        Me.lblHinBnrNm4.ForeColor = System.Drawing.Color.Black
+        Me.lblHinBnrNm4.Location = New System.Drawing.Point(140, 1)
+        Me.lblHinBnrNm4.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblHinBnrNm4.Name = "lblHinBnrNm4"
+        Me.lblHinBnrNm4.Size = New System.Drawing.Size(110, 19)
+        Me.lblHinBnrNm4.TabIndex = 89
+        Me.lblHinBnrNm4.Text = "ＫＫＫＫＱＫＫ"
+        Me.lblHinBnrNm4.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'lblHinBnr6_Title
+        '
+        Me.lblHinBnr6_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblHinBnr6_Title.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.lblHinBnr6_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblHinBnr6_Title.Location = New System.Drawing.Point(520, 1)
+        Me.lblHinBnr6_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblHinBnr6_Title.Name = "lblHinBnr6_Title"
+        Me.lblHinBnr6_Title.Size = New System.Drawing.Size(80, 19)
+        Me.lblHinBnr6_Title.TabIndex = 93
+        Me.lblHinBnr6_Title.Text = "商品分類６"
+        Me.lblHinBnr6_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'pnlJoken2Line_8
+        '
+        Me.pnlJoken2Line_8.Controls.Add(Me.lblHinBnrNm3)
+        Me.pnlJoken2Line_8.Controls.Add(Me.lblHinBnr1_Title)
+        Me.pnlJoken2Line_8.Controls.Add(Me.txtHinBnrCd2)
+        Me.pnlJoken2Line_8.Controls.Add(Me.txtHinBnrCd3)
+        Me.pnlJoken2Line_8.Controls.Add(Me.lblHinBnr2_Title)
+        Me.pnlJoken2Line_8.Controls.Add(Me.txtHinBnrCd1)
+        Me.pnlJoken2Line_8.Controls.Add(Me.lblHinBnrNm2)
+        Me.pnlJoken2Line_8.Controls.Add(Me.lblHinBnr3_Title)
+        Me.pnlJoken2Line_8.Controls.Add(Me.lblHinBnrNm1)
+        Me.pnlJoken2Line_8.Dock = System.Windows.Forms.DockStyle.Top
+        Me.pnlJoken2Line_8.Location = New System.Drawing.Point(0, 147)
+        Me.pnlJoken2Line_8.Name = "pnlJoken2Line_8"
+        Me.pnlJoken2Line_8.Size = New System.Drawing.Size(778, 21)
+        Me.pnlJoken2Line_8.TabIndex = 8
+        '
+        'lblHinBnrNm3
+        '
+        Me.lblHinBnrNm3.AutoEllipsis = True
+        Me.lblHinBnrNm3.BackColor = System.Drawing.Color.Transparent
+        Me.lblHinBnrNm3.ForeColor = System.Drawing.Color.Black
+        Me.lblHinBnrNm3.Location = New System.Drawing.Point(654, 1)
+        Me.lblHinBnrNm3.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblHinBnrNm3.Name = "lblHinBnrNm3"
+        Me.lblHinBnrNm3.Size = New System.Drawing.Size(110, 19)
+        Me.lblHinBnrNm3.TabIndex = 86
+        Me.lblHinBnrNm3.Text = "ＫＫＫＫＱＫＫ"
+        Me.lblHinBnrNm3.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'lblHinBnr1_Title
+        '
+        Me.lblHinBnr1_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblHinBnr1_Title.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.lblHinBnr1_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblHinBnr1_Title.Location = New System.Drawing.Point(6, 1)
+        Me.lblHinBnr1_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblHinBnr1_Title.Name = "lblHinBnr1_Title"
+        Me.lblHinBnr1_Title.Size = New System.Drawing.Size(80, 19)
+        Me.lblHinBnr1_Title.TabIndex = 78
+        Me.lblHinBnr1_Title.Text = "商品分類１"
+        Me.lblHinBnr1_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'txtHinBnrCd2
+        '
+        Me.txtHinBnrCd2.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtHinBnrCd2.AllowSpace = GrapeCity.Win.Editors.AllowSpace.None
+        Me.txtHinBnrCd2.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtHinBnrCd2.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtHinBnrCd2.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtHinBnrCd2.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd
+        Me.txtHinBnrCd2.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup
+        Me.txtHinBnrCd2.Format = "Aa9#"
+        Me.txtHinBnrCd2.HighlightText = True
+        Me.txtHinBnrCd2.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtHinBnrCd2.Location = New System.Drawing.Point(340, 1)
+        Me.txtHinBnrCd2.MaxLength = 4
+        Me.txtHinBnrCd2.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte
+        Me.txtHinBnrCd2.Name = "txtHinBnrCd2"
+        Me.txtHinBnrCd2.orgInvalidCdClear = True
+        Me.txtHinBnrCd2.orgLabelNm1 = Nothing
+        Me.txtHinBnrCd2.orgLabelNm2 = Nothing
+        Me.txtHinBnrCd2.orgLabelRm = Me.lblHinBnrNm2
+        Me.txtHinBnrCd2.orgNeedHinKouseihinFl = FK02.FK02Hin_KanseihinParam.All
+        Me.txtHinBnrCd2.orgNeedHinKouseihinFlLock = FK02.FK02Hin_KanseihinParam.All
+        Me.txtHinBnrCd2.orgNeedHinLotFl = FK02.FK02Hin_LotFlParam.All
+        Me.txtHinBnrCd2.orgNeedHinLotLock = FK02.FK02Hin_LotFlParam.All
+        Me.txtHinBnrCd2.orgNeedKeyDownSansyo = True
+        Me.txtHinBnrCd2.orgNeedValidCheck = True
+        Me.txtHinBnrCd2.orgNeedZaikoYou = False
+        Me.txtHinBnrCd2.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
+        Me.txtHinBnrCd2.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.HinBnr2
+        Me.txtHinBnrCd2.Size = New System.Drawing.Size(54, 19)
+        Me.txtHinBnrCd2.TabIndex = 1
+        Me.txtHinBnrCd2.Text = "XXXX"
+        '
+        'lblHinBnrNm2
+        '
+        Me.lblHinBnrNm2.AutoEllipsis = True
+        Me.lblHinBnrNm2.BackColor = System.Drawing.Color.Transparent
+        Me.lblHinBnrNm2.ForeColor = System.Drawing.Color.Black
+        Me.lblHinBnrNm2.Location = New System.Drawing.Point(394, 1)
+        Me.lblHinBnrNm2.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblHinBnrNm2.Name = "lblHinBnrNm2"
+        Me.lblHinBnrNm2.Size = New System.Drawing.Size(110, 19)
+        Me.lblHinBnrNm2.TabIndex = 83
+        Me.lblHinBnrNm2.Text = "ＫＫＫＫＱＫＫ"
+        Me.lblHinBnrNm2.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'txtHinBnrCd3
+        '
+        Me.txtHinBnrCd3.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtHinBnrCd3.AllowSpace = GrapeCity.Win.Editors.AllowSpace.None
+        Me.txtHinBnrCd3.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtHinBnrCd3.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtHinBnrCd3.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtHinBnrCd3.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd
+        Me.txtHinBnrCd3.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup
+        Me.txtHinBnrCd3.Format = "Aa9#"
+        Me.txtHinBnrCd3.HighlightText = True
+        Me.txtHinBnrCd3.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtHinBnrCd3.Location = New System.Drawing.Point(600, 1)
+        Me.txtHinBnrCd3.MaxLength = 4
+        Me.txtHinBnrCd3.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte
+        Me.txtHinBnrCd3.Name = "txtHinBnrCd3"
+        Me.txtHinBnrCd3.orgInvalidCdClear = True
+        Me.txtHinBnrCd3.orgLabelNm1 = Nothing
+        Me.txtHinBnrCd3.orgLabelNm2 = Nothing
+        Me.txtHinBnrCd3.orgLabelRm = Me.lblHinBnrNm3
+        Me.txtHinBnrCd3.orgNeedHinKouseihinFl = FK02.FK02Hin_KanseihinParam.All
+        Me.txtHinBnrCd3.orgNeedHinKouseihinFlLock = FK02.FK02Hin_KanseihinParam.All
+        Me.txtHinBnrCd3.orgNeedHinLotFl = FK02.FK02Hin_LotFlParam.All
+        Me.txtHinBnrCd3.orgNeedHinLotLock = FK02.FK02Hin_LotFlParam.All
+        Me.txtHinBnrCd3.orgNeedKeyDownSansyo = True
+        Me.txtHinBnrCd3.orgNeedValidCheck = True
+        Me.txtHinBnrCd3.orgNeedZaikoYou = False
+        Me.txtHinBnrCd3.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
+        Me.txtHinBnrCd3.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.HinBnr3
+        Me.txtHinBnrCd3.Size = New System.Drawing.Size(54, 19)
+        Me.txtHinBnrCd3.TabIndex = 2
+        Me.txtHinBnrCd3.Text = "XXXX"
+        '
+        'lblHinBnr2_Title
+        '
+        Me.lblHinBnr2_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblHinBnr2_Title.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.lblHinBnr2_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblHinBnr2_Title.Location = New System.Drawing.Point(260, 1)
+        Me.lblHinBnr2_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblHinBnr2_Title.Name = "lblHinBnr2_Title"
+        Me.lblHinBnr2_Title.Size = New System.Drawing.Size(80, 19)
+        Me.lblHinBnr2_Title.TabIndex = 81
+        Me.lblHinBnr2_Title.Text = "商品分類２"
+        Me.lblHinBnr2_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'txtHinBnrCd1
+        '
+        Me.txtHinBnrCd1.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtHinBnrCd1.AllowSpace = GrapeCity.Win.Editors.AllowSpace.None
+        Me.txtHinBnrCd1.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtHinBnrCd1.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtHinBnrCd1.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtHinBnrCd1.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd
+        Me.txtHinBnrCd1.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup
+        Me.txtHinBnrCd1.Format = "Aa9#"
+        Me.txtHinBnrCd1.HighlightText = True
+        Me.txtHinBnrCd1.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtHinBnrCd1.Location = New System.Drawing.Point(86, 1)
+        Me.txtHinBnrCd1.MaxLength = 4
+        Me.txtHinBnrCd1.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte
+        Me.txtHinBnrCd1.Name = "txtHinBnrCd1"
+        Me.txtHinBnrCd1.orgInvalidCdClear = True
+        Me.txtHinBnrCd1.orgLabelNm1 = Nothing
+        Me.txtHinBnrCd1.orgLabelNm2 = Nothing
+        Me.txtHinBnrCd1.orgLabelRm = Me.lblHinBnrNm1
+        Me.txtHinBnrCd1.orgNeedHinKouseihinFl = FK02.FK02Hin_KanseihinParam.All
+        Me.txtHinBnrCd1.orgNeedHinKouseihinFlLock = FK02.FK02Hin_KanseihinParam.All
+        Me.txtHinBnrCd1.orgNeedHinLotFl = FK02.FK02Hin_LotFlParam.All
+        Me.txtHinBnrCd1.orgNeedHinLotLock = FK02.FK02Hin_LotFlParam.All
+        Me.txtHinBnrCd1.orgNeedKeyDownSansyo = True
+        Me.txtHinBnrCd1.orgNeedValidCheck = True
+        Me.txtHinBnrCd1.orgNeedZaikoYou = False
+        Me.txtHinBnrCd1.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
+        Me.txtHinBnrCd1.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.HinBnr1
+        Me.txtHinBnrCd1.Size = New System.Drawing.Size(54, 19)
+        Me.txtHinBnrCd1.TabIndex = 0
+        Me.txtHinBnrCd1.Text = "XXXX"
+        '
+        'lblHinBnrNm1
+        '
+        Me.lblHinBnrNm1.AutoEllipsis = True
+        Me.lblHinBnrNm1.BackColor = System.Drawing.Color.Transparent
+        Me.lblHinBnrNm1.ForeColor = System.Drawing.Color.Black
+        Me.lblHinBnrNm1.Location = New System.Drawing.Point(140, 1)
+        Me.lblHinBnrNm1.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblHinBnrNm1.Name = "lblHinBnrNm1"
+        Me.lblHinBnrNm1.Size = New System.Drawing.Size(110, 19)
+        Me.lblHinBnrNm1.TabIndex = 80
+        Me.lblHinBnrNm1.Text = "ＫＫＫＫＱＫＫ"
+        Me.lblHinBnrNm1.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'lblHinBnr3_Title
+        '
+        Me.lblHinBnr3_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblHinBnr3_Title.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.lblHinBnr3_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblHinBnr3_Title.Location = New System.Drawing.Point(520, 1)
+        Me.lblHinBnr3_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblHinBnr3_Title.Name = "lblHinBnr3_Title"
+        Me.lblHinBnr3_Title.Size = New System.Drawing.Size(80, 19)
+        Me.lblHinBnr3_Title.TabIndex = 84
+        Me.lblHinBnr3_Title.Text = "商品分類３"
+        Me.lblHinBnr3_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'pnlJoken2Line_7
+        '
+        Me.pnlJoken2Line_7.Controls.Add(Me.txtFinYmd_To)
+        Me.pnlJoken2Line_7.Controls.Add(Me.Label8)
+        Me.pnlJoken2Line_7.Controls.Add(Me.txtNoukiYmd_To)
+        Me.pnlJoken2Line_7.Controls.Add(Me.Label10)
+        Me.pnlJoken2Line_7.Controls.Add(Me.Label12)
+        Me.pnlJoken2Line_7.Controls.Add(Me.txtNoukiYmd_Fr)
+        Me.pnlJoken2Line_7.Controls.Add(Me.Label4)
+        Me.pnlJoken2Line_7.Controls.Add(Me.txtFinYmd_Fr)
+        Me.pnlJoken2Line_7.Dock = System.Windows.Forms.DockStyle.Top
+        Me.pnlJoken2Line_7.Location = New System.Drawing.Point(0, 126)
+        Me.pnlJoken2Line_7.Name = "pnlJoken2Line_7"
+        Me.pnlJoken2Line_7.Size = New System.Drawing.Size(778, 21)
+        Me.pnlJoken2Line_7.TabIndex = 7
+        '
+        'txtFinYmd_To
+        '
+        Me.txtFinYmd_To.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtFinYmd_To.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtFinYmd_To.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtFinYmd_To.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtFinYmd_To.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup
+        Me.txtFinYmd_To.HighlightText = GrapeCity.Win.Editors.HighlightText.All
+        Me.txtFinYmd_To.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtFinYmd_To.Location = New System.Drawing.Point(605, 1)
+        Me.txtFinYmd_To.Name = "txtFinYmd_To"
+        Me.txtFinYmd_To.orgInvalidValueAction = GrapeCity.Win.Editors.ValueProcessOption.DisplayEmpty
+        Me.txtFinYmd_To.orgMaxValue = "9999/12/31"
+        Me.txtFinYmd_To.orgMinValue = "0001/01/01"
+        Me.txtFinYmd_To.PromptChar = Global.Microsoft.VisualBasic.ChrW(32)
+        Me.txtFinYmd_To.Size = New System.Drawing.Size(95, 19)
+        Me.txtFinYmd_To.TabIndex = 3
+        Me.txtFinYmd_To.Value = New Date(2010, 6, 11, 12, 0, 0, 0)
+        '
+        'Label8
+        '
+        Me.Label8.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.Label8.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label8.ForeColor = System.Drawing.Color.Black
+        Me.Label8.Location = New System.Drawing.Point(6, 1)
+        Me.Label8.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.Label8.Name = "Label8"
+        Me.Label8.Size = New System.Drawing.Size(80, 19)
+        Me.Label8.TabIndex = 15
+        Me.Label8.Text = "加工納期"
+        Me.Label8.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'txtNoukiYmd_To
+        '
+        Me.txtNoukiYmd_To.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtNoukiYmd_To.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtNoukiYmd_To.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtNoukiYmd_To.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtNoukiYmd_To.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup
+        Me.txtNoukiYmd_To.HighlightText = GrapeCity.Win.Editors.HighlightText.All
+        Me.txtNoukiYmd_To.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtNoukiYmd_To.Location = New System.Drawing.Point(211, 1)
+        Me.txtNoukiYmd_To.Name = "txtNoukiYmd_To"
+        Me.txtNoukiYmd_To.orgInvalidValueAction = GrapeCity.Win.Editors.ValueProcessOption.DisplayEmpty
+        Me.txtNoukiYmd_To.orgMaxValue = "9999/12/31"
+        Me.txtNoukiYmd_To.orgMinValue = "0001/01/01"
+        Me.txtNoukiYmd_To.PromptChar = Global.Microsoft.VisualBasic.ChrW(32)
+        Me.txtNoukiYmd_To.Size = New System.Drawing.Size(95, 19)
+        Me.txtNoukiYmd_To.TabIndex = 1
+        Me.txtNoukiYmd_To.Value = New Date(2010, 6, 11, 12, 0, 0, 0)
+        '
+        'Label10
+        '
+        Me.Label10.BackColor = System.Drawing.Color.Transparent
+        Me.Label10.ForeColor = System.Drawing.Color.Black
+        Me.Label10.Location = New System.Drawing.Point(581, 1)
+        Me.Label10.Name = "Label10"
+        Me.Label10.Size = New System.Drawing.Size(20, 21)
+        Me.Label10.TabIndex = 21
+        Me.Label10.Text = "～"
+        Me.Label10.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'Label12
+        '
+        Me.Label12.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.Label12.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label12.ForeColor = System.Drawing.Color.Black
+        Me.Label12.Location = New System.Drawing.Point(400, 1)
+        Me.Label12.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.Label12.Name = "Label12"
+        Me.Label12.Size = New System.Drawing.Size(80, 19)
+        Me.Label12.TabIndex = 19
+        Me.Label12.Text = "加工完成日"
+        Me.Label12.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'txtNoukiYmd_Fr
+        '
+        Me.txtNoukiYmd_Fr.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtNoukiYmd_Fr.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtNoukiYmd_Fr.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtNoukiYmd_Fr.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtNoukiYmd_Fr.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup
+        Me.txtNoukiYmd_Fr.HighlightText = GrapeCity.Win.Editors.HighlightText.All
+        Me.txtNoukiYmd_Fr.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtNoukiYmd_Fr.Location = New System.Drawing.Point(86, 1)
+        Me.txtNoukiYmd_Fr.Name = "txtNoukiYmd_Fr"
+        Me.txtNoukiYmd_Fr.orgInvalidValueAction = GrapeCity.Win.Editors.ValueProcessOption.DisplayEmpty
+        Me.txtNoukiYmd_Fr.orgMaxValue = "9999/12/31"
+        Me.txtNoukiYmd_Fr.orgMinValue = "0001/01/01"
+        Me.txtNoukiYmd_Fr.PromptChar = Global.Microsoft.VisualBasic.ChrW(32)
+        Me.txtNoukiYmd_Fr.Size = New System.Drawing.Size(95, 19)
+        Me.txtNoukiYmd_Fr.TabIndex = 0
+        Me.txtNoukiYmd_Fr.Value = New Date(2010, 6, 11, 12, 0, 0, 0)
+        '
+        'Label4
+        '
+        Me.Label4.BackColor = System.Drawing.Color.Transparent
+        Me.Label4.ForeColor = System.Drawing.Color.Black
+        Me.Label4.Location = New System.Drawing.Point(187, 1)
+        Me.Label4.Name = "Label4"
+        Me.Label4.Size = New System.Drawing.Size(20, 21)
+        Me.Label4.TabIndex = 17
+        Me.Label4.Text = "～"
+        Me.Label4.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'txtFinYmd_Fr
+        '
+        Me.txtFinYmd_Fr.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtFinYmd_Fr.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtFinYmd_Fr.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtFinYmd_Fr.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtFinYmd_Fr.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup
+        Me.txtFinYmd_Fr.HighlightText = GrapeCity.Win.Editors.HighlightText.All
+        Me.txtFinYmd_Fr.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtFinYmd_Fr.Location = New System.Drawing.Point(480, 1)
+        Me.txtFinYmd_Fr.Name = "txtFinYmd_Fr"
+        Me.txtFinYmd_Fr.orgInvalidValueAction = GrapeCity.Win.Editors.ValueProcessOption.DisplayEmpty
+        Me.txtFinYmd_Fr.orgMaxValue = "9999/12/31"
+        Me.txtFinYmd_Fr.orgMinValue = "0001/01/01"
+        Me.txtFinYmd_Fr.PromptChar = Global.Microsoft.VisualBasic.ChrW(32)
+        Me.txtFinYmd_Fr.Size = New System.Drawing.Size(95, 19)
+        Me.txtFinYmd_Fr.TabIndex = 2
+        Me.txtFinYmd_Fr.Value = New Date(2010, 6, 11, 12, 0, 0, 0)
+        '
+        'pnlJoken2Line_6
+        '
+        Me.pnlJoken2Line_6.Controls.Add(Me.txtSunpou4_To)
+        Me.pnlJoken2Line_6.Controls.Add(Me.Label31)
+        Me.pnlJoken2Line_6.Controls.Add(Me.txtSunpou4_Fr)
+        Me.pnlJoken2Line_6.Controls.Add(Me.Label32)
+        Me.pnlJoken2Line_6.Dock = System.Windows.Forms.DockStyle.Top
+        Me.pnlJoken2Line_6.Location = New System.Drawing.Point(0, 105)
+        Me.pnlJoken2Line_6.Name = "pnlJoken2Line_6"
+        Me.pnlJoken2Line_6.Size = New System.Drawing.Size(778, 21)
+        Me.pnlJoken2Line_6.TabIndex = 6
+        '
+        'txtSunpou4_To
+        '
+        Me.txtSunpou4_To.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtSunpou4_To.ContentAlignment = System.Drawing.ContentAlignment.MiddleRight
+        Me.txtSunpou4_To.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtSunpou4_To.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtSunpou4_To.DropDown.AllowDrop = False
+        Me.txtSunpou4_To.Fields.DecimalPart.MaxDigits = 2
+        Me.txtSunpou4_To.Fields.IntegerPart.GroupSizes = New Integer(-1) {}
+        Me.txtSunpou4_To.Fields.IntegerPart.MaxDigits = 6
+        Me.txtSunpou4_To.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup
+        Me.txtSunpou4_To.HighlightText = True
+        Me.txtSunpou4_To.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtSunpou4_To.Location = New System.Drawing.Point(184, 1)
+        Me.txtSunpou4_To.Name = "txtSunpou4_To"
+        Me.txtSunpou4_To.orgDisableArrowKeys = False
+        Me.txtSunpou4_To.orgInvalidValueAction = GrapeCity.Win.Editors.ValueProcessOption.DisplayEmpty
+        Me.txtSunpou4_To.orgMaxValue = New Decimal(New Integer() {9999, 0, 0, 0})
+        Me.txtSunpou4_To.orgMinValue = New Decimal(New Integer() {0, 0, 0, 0})
+        Me.txtSunpou4_To.Size = New System.Drawing.Size(74, 19)
+        Me.txtSunpou4_To.Spin.AllowSpin = False
+        Me.txtSunpou4_To.Spin.SpinOnKeys = False
+        Me.txtSunpou4_To.Spin.Wrap = False
+        Me.txtSunpou4_To.TabIndex = 122
+        Me.txtSunpou4_To.Value = New Decimal(New Integer() {99999999, 0, 0, 131072})
+        '
+        'Label31
+        '
+        Me.Label31.BackColor = System.Drawing.Color.Transparent
+        Me.Label31.ForeColor = System.Drawing.Color.Black
+        Me.Label31.Location = New System.Drawing.Point(163, 3)
+        Me.Label31.Name = "Label31"
+        Me.Label31.Size = New System.Drawing.Size(20, 21)
+        Me.Label31.TabIndex = 120
+        Me.Label31.Text = "～"
+        Me.Label31.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'txtSunpou4_Fr
+        '
+        Me.txtSunpou4_Fr.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtSunpou4_Fr.ContentAlignment = System.Drawing.ContentAlignment.MiddleRight
+        Me.txtSunpou4_Fr.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtSunpou4_Fr.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtSunpou4_Fr.DropDown.AllowDrop = False
+        Me.txtSunpou4_Fr.Fields.DecimalPart.MaxDigits = 2
+        Me.txtSunpou4_Fr.Fields.IntegerPart.GroupSizes = New Integer(-1) {}
+        Me.txtSunpou4_Fr.Fields.IntegerPart.MaxDigits = 6
+        Me.txtSunpou4_Fr.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup
+        Me.txtSunpou4_Fr.HighlightText = True
+        Me.txtSunpou4_Fr.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtSunpou4_Fr.Location = New System.Drawing.Point(86, 1)
+        Me.txtSunpou4_Fr.Name = "txtSunpou4_Fr"
+        Me.txtSunpou4_Fr.orgDisableArrowKeys = False
+        Me.txtSunpou4_Fr.orgInvalidValueAction = GrapeCity.Win.Editors.ValueProcessOption.DisplayEmpty
+        Me.txtSunpou4_Fr.orgMaxValue = New Decimal(New Integer() {9999, 0, 0, 0})
+        Me.txtSunpou4_Fr.orgMinValue = New Decimal(New Integer() {0, 0, 0, 0})
+        Me.txtSunpou4_Fr.Size = New System.Drawing.Size(74, 19)
+        Me.txtSunpou4_Fr.Spin.AllowSpin = False
+        Me.txtSunpou4_Fr.Spin.SpinOnKeys = False
+        Me.txtSunpou4_Fr.Spin.Wrap = False
+        Me.txtSunpou4_Fr.TabIndex = 119
+        Me.txtSunpou4_Fr.Value = New Decimal(New Integer() {99999999, 0, 0, 131072})
+        '
+        'Label32
+        '
+        Me.Label32.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.Label32.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label32.ForeColor = System.Drawing.Color.Black
+        Me.Label32.Location = New System.Drawing.Point(6, 1)
+        Me.Label32.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.Label32.Name = "Label32"
+        Me.Label32.Size = New System.Drawing.Size(80, 19)
+        Me.Label32.TabIndex = 121
+        Me.Label32.Text = "長さ"
+        Me.Label32.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'pnlJoken2Line_5
+        '
+        Me.pnlJoken2Line_5.Controls.Add(Me.txtSunpou2_To)
+        Me.pnlJoken2Line_5.Controls.Add(Me.Label15)
+        Me.pnlJoken2Line_5.Controls.Add(Me.txtSunpou2_Fr)
+        Me.pnlJoken2Line_5.Controls.Add(Me.Label30)
+        Me.pnlJoken2Line_5.Controls.Add(Me.txtSunpou1_To)
+        Me.pnlJoken2Line_5.Controls.Add(Me.Label16)
+        Me.pnlJoken2Line_5.Controls.Add(Me.txtSunpou1_Fr)
+        Me.pnlJoken2Line_5.Controls.Add(Me.Label17)
+        Me.pnlJoken2Line_5.Dock = System.Windows.Forms.DockStyle.Top
+        Me.pnlJoken2Line_5.Location = New System.Drawing.Point(0, 84)
+        Me.pnlJoken2Line_5.Name = "pnlJoken2Line_5"
+        Me.pnlJoken2Line_5.Size = New System.Drawing.Size(778, 21)
+        Me.pnlJoken2Line_5.TabIndex = 5
+        '
+        'txtSunpou2_To
+        '
+        Me.txtSunpou2_To.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtSunpou2_To.ContentAlignment = System.Drawing.ContentAlignment.MiddleRight
+        Me.txtSunpou2_To.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtSunpou2_To.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtSunpou2_To.DropDown.AllowDrop = False
+        Me.txtSunpou2_To.Fields.DecimalPart.MaxDigits = 2
+        Me.txtSunpou2_To.Fields.IntegerPart.GroupSizes = New Integer(-1) {}
+        Me.txtSunpou2_To.Fields.IntegerPart.MaxDigits = 6
+        Me.txtSunpou2_To.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup
+        Me.txtSunpou2_To.HighlightText = True
+        Me.txtSunpou2_To.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtSunpou2_To.Location = New System.Drawing.Point(578, 1)
+        Me.txtSunpou2_To.Name = "txtSunpou2_To"
+        Me.txtSunpou2_To.orgDisableArrowKeys = False
+        Me.txtSunpou2_To.orgInvalidValueAction = GrapeCity.Win.Editors.ValueProcessOption.DisplayEmpty
+        Me.txtSunpou2_To.orgMaxValue = New Decimal(New Integer() {9999, 0, 0, 0})
+        Me.txtSunpou2_To.orgMinValue = New Decimal(New Integer() {0, 0, 0, 0})
+        Me.txtSunpou2_To.Size = New System.Drawing.Size(74, 19)
+        Me.txtSunpou2_To.Spin.AllowSpin = False
+        Me.txtSunpou2_To.Spin.SpinOnKeys = False
+        Me.txtSunpou2_To.Spin.Wrap = False
+        Me.txtSunpou2_To.TabIndex = 114
+        Me.txtSunpou2_To.Value = New Decimal(New Integer() {99999999, 0, 0, 131072})
+        '
+        'Label15
+        '
+        Me.Label15.BackColor = System.Drawing.Color.Transparent
+        Me.Label15.ForeColor = System.Drawing.Color.Black
+        Me.Label15.Location = New System.Drawing.Point(557, 3)
+        Me.Label15.Name = "Label15"
+        Me.Label15.Size = New System.Drawing.Size(20, 21)
+        Me.Label15.TabIndex = 112
+        Me.Label15.Text = "～"
+        Me.Label15.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'txtSunpou2_Fr
+        '
+        Me.txtSunpou2_Fr.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtSunpou2_Fr.ContentAlignment = System.Drawing.ContentAlignment.MiddleRight
+        Me.txtSunpou2_Fr.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtSunpou2_Fr.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtSunpou2_Fr.DropDown.AllowDrop = False
+        Me.txtSunpou2_Fr.Fields.DecimalPart.MaxDigits = 2
+        Me.txtSunpou2_Fr.Fields.IntegerPart.GroupSizes = New Integer(-1) {}
+        Me.txtSunpou2_Fr.Fields.IntegerPart.MaxDigits = 6
+        Me.txtSunpou2_Fr.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup
+        Me.txtSunpou2_Fr.HighlightText = True
+        Me.txtSunpou2_Fr.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtSunpou2_Fr.Location = New System.Drawing.Point(480, 1)
+        Me.txtSunpou2_Fr.Name = "txtSunpou2_Fr"
+        Me.txtSunpou2_Fr.orgDisableArrowKeys = False
+        Me.txtSunpou2_Fr.orgInvalidValueAction = GrapeCity.Win.Editors.ValueProcessOption.DisplayEmpty
+        Me.txtSunpou2_Fr.orgMaxValue = New Decimal(New Integer() {9999, 0, 0, 0})
+        Me.txtSunpou2_Fr.orgMinValue = New Decimal(New Integer() {0, 0, 0, 0})
+        Me.txtSunpou2_Fr.Size = New System.Drawing.Size(74, 19)
+        Me.txtSunpou2_Fr.Spin.AllowSpin = False
+        Me.txtSunpou2_Fr.Spin.SpinOnKeys = False
+        Me.txtSunpou2_Fr.Spin.Wrap = False
+        Me.txtSunpou2_Fr.TabIndex = 111
+        Me.txtSunpou2_Fr.Value = New Decimal(New Integer() {99999999, 0, 0, 131072})
+        '
+        'Label30
+        '
+        Me.Label30.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.Label30.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label30.ForeColor = System.Drawing.Color.Black
+        Me.Label30.Location = New System.Drawing.Point(400, 1)
+        Me.Label30.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.Label30.Name = "Label30"
+        Me.Label30.Size = New System.Drawing.Size(80, 19)
+        Me.Label30.TabIndex = 113
+        Me.Label30.Text = "寸法２"
+        Me.Label30.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'txtSunpou1_To
+        '
+        Me.txtSunpou1_To.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtSunpou1_To.ContentAlignment = System.Drawing.ContentAlignment.MiddleRight
+        Me.txtSunpou1_To.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtSunpou1_To.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtSunpou1_To.DropDown.AllowDrop = False
+        Me.txtSunpou1_To.Fields.DecimalPart.MaxDigits = 2
+        Me.txtSunpou1_To.Fields.IntegerPart.GroupSizes = New Integer(-1) {}
+        Me.txtSunpou1_To.Fields.IntegerPart.MaxDigits = 6
+        Me.txtSunpou1_To.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup
+        Me.txtSunpou1_To.HighlightText = True
+        Me.txtSunpou1_To.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtSunpou1_To.Location = New System.Drawing.Point(184, 1)
+        Me.txtSunpou1_To.Name = "txtSunpou1_To"
+        Me.txtSunpou1_To.orgDisableArrowKeys = False
+        Me.txtSunpou1_To.orgInvalidValueAction = GrapeCity.Win.Editors.ValueProcessOption.DisplayEmpty
+        Me.txtSunpou1_To.orgMaxValue = New Decimal(New Integer() {9999, 0, 0, 0})
+        Me.txtSunpou1_To.orgMinValue = New Decimal(New Integer() {0, 0, 0, 0})
+        Me.txtSunpou1_To.Size = New System.Drawing.Size(74, 19)
+        Me.txtSunpou1_To.Spin.AllowSpin = False
+        Me.txtSunpou1_To.Spin.SpinOnKeys = False
+        Me.txtSunpou1_To.Spin.Wrap = False
+        Me.txtSunpou1_To.TabIndex = 110
+        Me.txtSunpou1_To.Value = New Decimal(New Integer() {99999999, 0, 0, 131072})
+        '
+        'Label16
+        '
+        Me.Label16.BackColor = System.Drawing.Color.Transparent
+        Me.Label16.ForeColor = System.Drawing.Color.Black
+        Me.Label16.Location = New System.Drawing.Point(163, 3)
+        Me.Label16.Name = "Label16"
+        Me.Label16.Size = New System.Drawing.Size(20, 21)
+        Me.Label16.TabIndex = 108
+        Me.Label16.Text = "～"
+        Me.Label16.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'txtSunpou1_Fr
+        '
+        Me.txtSunpou1_Fr.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtSunpou1_Fr.ContentAlignment = System.Drawing.ContentAlignment.MiddleRight
+        Me.txtSunpou1_Fr.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtSunpou1_Fr.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtSunpou1_Fr.DropDown.AllowDrop = False
+        Me.txtSunpou1_Fr.Fields.DecimalPart.MaxDigits = 2
+        Me.txtSunpou1_Fr.Fields.IntegerPart.GroupSizes = New Integer(-1) {}
+        Me.txtSunpou1_Fr.Fields.IntegerPart.MaxDigits = 6
+        Me.txtSunpou1_Fr.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup
+        Me.txtSunpou1_Fr.HighlightText = True
+        Me.txtSunpou1_Fr.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtSunpou1_Fr.Location = New System.Drawing.Point(86, 1)
+        Me.txtSunpou1_Fr.Name = "txtSunpou1_Fr"
+        Me.txtSunpou1_Fr.orgDisableArrowKeys = False
+        Me.txtSunpou1_Fr.orgInvalidValueAction = GrapeCity.Win.Editors.ValueProcessOption.DisplayEmpty
+        Me.txtSunpou1_Fr.orgMaxValue = New Decimal(New Integer() {9999, 0, 0, 0})
+        Me.txtSunpou1_Fr.orgMinValue = New Decimal(New Integer() {0, 0, 0, 0})
+        Me.txtSunpou1_Fr.Size = New System.Drawing.Size(74, 19)
+        Me.txtSunpou1_Fr.Spin.AllowSpin = False
+        Me.txtSunpou1_Fr.Spin.SpinOnKeys = False
+        Me.txtSunpou1_Fr.Spin.Wrap = False
+        Me.txtSunpou1_Fr.TabIndex = 107
+        Me.txtSunpou1_Fr.Value = New Decimal(New Integer() {99999999, 0, 0, 131072})
+        '
+        'Label17
+        '
+        Me.Label17.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.Label17.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label17.ForeColor = System.Drawing.Color.Black
+        Me.Label17.Location = New System.Drawing.Point(6, 1)
+        Me.Label17.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.Label17.Name = "Label17"
+        Me.Label17.Size = New System.Drawing.Size(80, 19)
+        Me.Label17.TabIndex = 109
+        Me.Label17.Text = "寸法１"
+        Me.Label17.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'pnlJoken2Line_4
+        '
+        Me.pnlJoken2Line_4.Controls.Add(Me.Label20)
+        Me.pnlJoken2Line_4.Controls.Add(Me.txtHinNm_Like)
+        Me.pnlJoken2Line_4.Controls.Add(Me.Label21)
+        Me.pnlJoken2Line_4.Controls.Add(Me.lblHinRm)
+        Me.pnlJoken2Line_4.Controls.Add(Me.txtHinCd)
+        Me.pnlJoken2Line_4.Controls.Add(Me.Label18)
+        Me.pnlJoken2Line_4.Dock = System.Windows.Forms.DockStyle.Top
+        Me.pnlJoken2Line_4.Location = New System.Drawing.Point(0, 63)
+        Me.pnlJoken2Line_4.Name = "pnlJoken2Line_4"
+        Me.pnlJoken2Line_4.Size = New System.Drawing.Size(778, 21)
+        Me.pnlJoken2Line_4.TabIndex = 4
+        '
+        'Label20
+        '
+        Me.Label20.BackColor = System.Drawing.Color.Transparent
+        Me.Label20.ForeColor = System.Drawing.Color.Black
+        Me.Label20.Location = New System.Drawing.Point(630, 1)
+        Me.Label20.Name = "Label20"
+        Me.Label20.Size = New System.Drawing.Size(49, 19)
+        Me.Label20.TabIndex = 82
+        Me.Label20.Text = "を含む"
+        Me.Label20.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'txtHinNm_Like
+        '
+        Me.txtHinNm_Like.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtHinNm_Like.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.Cut
+        Me.txtHinNm_Like.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtHinNm_Like.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtHinNm_Like.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtHinNm_Like.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd
+        Me.txtHinNm_Like.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup
+        Me.txtHinNm_Like.HighlightText = True
+        Me.txtHinNm_Like.ImeMode = System.Windows.Forms.ImeMode.Hiragana
+        Me.txtHinNm_Like.Location = New System.Drawing.Point(480, 1)
+        Me.txtHinNm_Like.MaxLength = 20
+        Me.txtHinNm_Like.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte
+        Me.txtHinNm_Like.Name = "txtHinNm_Like"
+        Me.txtHinNm_Like.Size = New System.Drawing.Size(150, 19)
+        Me.txtHinNm_Like.TabIndex = 1
+        Me.txtHinNm_Like.Text = "ＫＫＫＫＱＫＫＫＫＱ"
+        '
+        'Label21
+        '
+        Me.Label21.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.Label21.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label21.ForeColor = System.Drawing.Color.Black
+        Me.Label21.Location = New System.Drawing.Point(400, 1)
+        Me.Label21.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.Label21.Name = "Label21"
+        Me.Label21.Size = New System.Drawing.Size(80, 19)
+        Me.Label21.TabIndex = 80
+        Me.Label21.Text = "品名"
+        Me.Label21.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'lblHinRm
+        '
+        Me.lblHinRm.BackColor = System.Drawing.Color.Transparent
+        Me.lblHinRm.ForeColor = System.Drawing.Color.Black
+        Me.lblHinRm.Location = New System.Drawing.Point(246, 1)
+        Me.lblHinRm.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblHinRm.Name = "lblHinRm"
+        Me.lblHinRm.Size = New System.Drawing.Size(150, 19)
+        Me.lblHinRm.TabIndex = 74
+        Me.lblHinRm.Text = "ＫＫＫＫＱＫＫＫＫＱ"
+        Me.lblHinRm.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'txtHinCd
+        '
+        Me.txtHinCd.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtHinCd.AllowSpace = GrapeCity.Win.Editors.AllowSpace.None
+        Me.txtHinCd.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtHinCd.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtHinCd.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtHinCd.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd
+        Me.txtHinCd.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup
+        Me.txtHinCd.Format = "Aa9#"
+        Me.txtHinCd.HighlightText = True
+        Me.txtHinCd.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtHinCd.Location = New System.Drawing.Point(86, 1)
+        Me.txtHinCd.MaxLength = 20
+        Me.txtHinCd.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte
+        Me.txtHinCd.Name = "txtHinCd"
+        Me.txtHinCd.orgInvalidCdClear = True
+        Me.txtHinCd.orgLabelNm1 = Nothing
+        Me.txtHinCd.orgLabelNm2 = Nothing
+        Me.txtHinCd.orgLabelRm = Me.lblHinRm
+        Me.txtHinCd.orgNeedHinKouseihinFl = FK02.FK02Hin_KanseihinParam.All
+        Me.txtHinCd.orgNeedHinKouseihinFlLock = FK02.FK02Hin_KanseihinParam.All
+        Me.txtHinCd.orgNeedHinLotFl = FK02.FK02Hin_LotFlParam.All
+        Me.txtHinCd.orgNeedHinLotLock = FK02.FK02Hin_LotFlParam.All
+        Me.txtHinCd.orgNeedKeyDownSansyo = True
+        Me.txtHinCd.orgNeedValidCheck = True
+        Me.txtHinCd.orgNeedZaikoYou = False
+        Me.txtHinCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
+        Me.txtHinCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Hin
+        Me.txtHinCd.Size = New System.Drawing.Size(160, 19)
+        Me.txtHinCd.TabIndex = 0
+        Me.txtHinCd.Text = "XXXXQXXXXQXXXXQXXXXQ"
+        '
+        'Label18
+        '
+        Me.Label18.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.Label18.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label18.ForeColor = System.Drawing.Color.Black
+        Me.Label18.Location = New System.Drawing.Point(6, 1)
+        Me.Label18.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.Label18.Name = "Label18"
+        Me.Label18.Size = New System.Drawing.Size(80, 19)
+        Me.Label18.TabIndex = 72
+        Me.Label18.Text = "商品"
+        Me.Label18.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'pnlJoken2Line_3
+        '
+        Me.pnlJoken2Line_3.Controls.Add(Me.txtKakousyucd)
+        Me.pnlJoken2Line_3.Controls.Add(Me.Label13)
+        Me.pnlJoken2Line_3.Controls.Add(Me.lblKakouSyuNm)
+        Me.pnlJoken2Line_3.Dock = System.Windows.Forms.DockStyle.Top
+        Me.pnlJoken2Line_3.Location = New System.Drawing.Point(0, 42)
+        Me.pnlJoken2Line_3.Name = "pnlJoken2Line_3"
+        Me.pnlJoken2Line_3.Size = New System.Drawing.Size(778, 21)
+        Me.pnlJoken2Line_3.TabIndex = 3
+        '
+        'txtKakousyucd
+        '
+        Me.txtKakousyucd.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtKakousyucd.AllowSpace = GrapeCity.Win.Editors.AllowSpace.None
+        Me.txtKakousyucd.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtKakousyucd.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtKakousyucd.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtKakousyucd.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd
+        Me.txtKakousyucd.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup
+        Me.txtKakousyucd.Format = "Aa9#"
+        Me.txtKakousyucd.HighlightText = True
+        Me.txtKakousyucd.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtKakousyucd.Location = New System.Drawing.Point(86, 1)
+        Me.txtKakousyucd.MaxLength = 4
+        Me.txtKakousyucd.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte
+        Me.txtKakousyucd.Name = "txtKakousyucd"
+        Me.txtKakousyucd.orgInvalidCdClear = True
+        Me.txtKakousyucd.orgLabelNm1 = Nothing
+        Me.txtKakousyucd.orgLabelNm2 = Nothing
+        Me.txtKakousyucd.orgLabelRm = Me.lblKakouSyuNm
+        Me.txtKakousyucd.orgNeedHinKouseihinFl = FK02.FK02Hin_KanseihinParam.All
+        Me.txtKakousyucd.orgNeedHinKouseihinFlLock = FK02.FK02Hin_KanseihinParam.All
+        Me.txtKakousyucd.orgNeedHinLotFl = FK02.FK02Hin_LotFlParam.All
+        Me.txtKakousyucd.orgNeedHinLotLock = FK02.FK02Hin_LotFlParam.All
+        Me.txtKakousyucd.orgNeedKeyDownSansyo = True
+        Me.txtKakousyucd.orgNeedValidCheck = True
+        Me.txtKakousyucd.orgNeedZaikoYou = False
+        Me.txtKakousyucd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
+        Me.txtKakousyucd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Kakousyu
+        Me.txtKakousyucd.Size = New System.Drawing.Size(54, 19)
+        Me.txtKakousyucd.TabIndex = 17
+        Me.txtKakousyucd.Text = "XX"
+        '
+        'lblKakouSyuNm
+        '
+        Me.lblKakouSyuNm.AutoSize = True
+        Me.lblKakouSyuNm.ForeColor = System.Drawing.Color.Black
+        Me.lblKakouSyuNm.Location = New System.Drawing.Point(150, 4)
+        Me.lblKakouSyuNm.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblKakouSyuNm.Name = "lblKakouSyuNm"
+        Me.lblKakouSyuNm.Size = New System.Drawing.Size(77, 13)
+        Me.lblKakouSyuNm.TabIndex = 16
+        Me.lblKakouSyuNm.Text = "ＫＫＫＫＱ"
+        Me.lblKakouSyuNm.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label13
+        '
+        Me.Label13.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.Label13.ForeColor = System.Drawing.Color.Black
+        Me.Label13.Location = New System.Drawing.Point(6, 1)
+        Me.Label13.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.Label13.Name = "Label13"
+        Me.Label13.Size = New System.Drawing.Size(80, 19)
+        Me.Label13.TabIndex = 14
+        Me.Label13.Text = "加工種別"
+        Me.Label13.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'pnlJoken2Line_2
+        '
+        Me.pnlJoken2Line_2.Controls.Add(Me.lblTanRm)
+        Me.pnlJoken2Line_2.Controls.Add(Me.txtTanCd)
+        Me.pnlJoken2Line_2.Controls.Add(Me.Label14)
+        Me.pnlJoken2Line_2.Controls.Add(Me.lblBukaRm)
+        Me.pnlJoken2Line_2.Controls.Add(Me.txtBukaCd)
+        Me.pnlJoken2Line_2.Controls.Add(Me.Label11)
+        Me.pnlJoken2Line_2.Controls.Add(Me.cboJigyou)
+        Me.pnlJoken2Line_2.Controls.Add(Me.Label9)
+        Me.pnlJoken2Line_2.Dock = System.Windows.Forms.DockStyle.Top
+        Me.pnlJoken2Line_2.Location = New System.Drawing.Point(0, 21)
+        Me.pnlJoken2Line_2.Name = "pnlJoken2Line_2"
+        Me.pnlJoken2Line_2.Size = New System.Drawing.Size(778, 21)
+        Me.pnlJoken2Line_2.TabIndex = 2
+        '
+        'lblTanRm
+        '
+        Me.lblTanRm.BackColor = System.Drawing.Color.Transparent
+        Me.lblTanRm.ForeColor = System.Drawing.Color.Black
+        Me.lblTanRm.Location = New System.Drawing.Point(534, 1)
+        Me.lblTanRm.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblTanRm.Name = "lblTanRm"
+        Me.lblTanRm.Size = New System.Drawing.Size(80, 19)
+        Me.lblTanRm.TabIndex = 68
+        Me.lblTanRm.Text = "ＫＫＫＫＱ"
+        Me.lblTanRm.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'txtTanCd
+        '
+        Me.txtTanCd.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtTanCd.AllowSpace = GrapeCity.Win.Editors.AllowSpace.None
+        Me.txtTanCd.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtTanCd.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtTanCd.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtTanCd.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd
+        Me.txtTanCd.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup
+        Me.txtTanCd.Format = "Aa9#"
+        Me.txtTanCd.HighlightText = True
+        Me.txtTanCd.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtTanCd.Location = New System.Drawing.Point(480, 1)
+        Me.txtTanCd.MaxLength = 4
+        Me.txtTanCd.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte
+        Me.txtTanCd.Name = "txtTanCd"
+        Me.txtTanCd.orgInvalidCdClear = True
+        Me.txtTanCd.orgLabelNm1 = Nothing
+        Me.txtTanCd.orgLabelNm2 = Nothing
+        Me.txtTanCd.orgLabelRm = Me.lblTanRm
+        Me.txtTanCd.orgNeedHinKouseihinFl = FK02.FK02Hin_KanseihinParam.All
+        Me.txtTanCd.orgNeedHinKouseihinFlLock = FK02.FK02Hin_KanseihinParam.All
+        Me.txtTanCd.orgNeedHinLotFl = FK02.FK02Hin_LotFlParam.All
+        Me.txtTanCd.orgNeedHinLotLock = FK02.FK02Hin_LotFlParam.All
+        Me.txtTanCd.orgNeedKeyDownSansyo = True
+        Me.txtTanCd.orgNeedValidCheck = True
+        Me.txtTanCd.orgNeedZaikoYou = False
+        Me.txtTanCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
+        Me.txtTanCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Tanto
+        Me.txtTanCd.Size = New System.Drawing.Size(54, 19)
+        Me.txtTanCd.TabIndex = 3
+        Me.txtTanCd.Text = "XXXX"
+        '
+        'Label14
+        '
+        Me.Label14.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.Label14.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label14.ForeColor = System.Drawing.Color.Black
+        Me.Label14.Location = New System.Drawing.Point(400, 1)
+        Me.Label14.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.Label14.Name = "Label14"
+        Me.Label14.Size = New System.Drawing.Size(80, 19)
+        Me.Label14.TabIndex = 66
+        Me.Label14.Text = "担当者"
+        Me.Label14.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'lblBukaRm
+        '
+        Me.lblBukaRm.BackColor = System.Drawing.Color.Transparent
+        Me.lblBukaRm.ForeColor = System.Drawing.Color.Black
+        Me.lblBukaRm.Location = New System.Drawing.Point(290, 1)
+        Me.lblBukaRm.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblBukaRm.Name = "lblBukaRm"
+        Me.lblBukaRm.Size = New System.Drawing.Size(80, 19)
+        Me.lblBukaRm.TabIndex = 65
+        Me.lblBukaRm.Text = "ＫＫＫＫＱ"
+        Me.lblBukaRm.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'txtBukaCd
+        '
+        Me.txtBukaCd.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtBukaCd.AllowSpace = GrapeCity.Win.Editors.AllowSpace.None
+        Me.txtBukaCd.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtBukaCd.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtBukaCd.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtBukaCd.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd
+        Me.txtBukaCd.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup
+        Me.txtBukaCd.Format = "Aa9#"
+        Me.txtBukaCd.HighlightText = True
+        Me.txtBukaCd.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtBukaCd.Location = New System.Drawing.Point(236, 1)
+        Me.txtBukaCd.MaxLength = 4
+        Me.txtBukaCd.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte
+        Me.txtBukaCd.Name = "txtBukaCd"
+        Me.txtBukaCd.orgInvalidCdClear = True
+        Me.txtBukaCd.orgLabelNm1 = Nothing
+        Me.txtBukaCd.orgLabelNm2 = Nothing
+        Me.txtBukaCd.orgLabelRm = Me.lblBukaRm
+        Me.txtBukaCd.orgNeedHinKouseihinFl = FK02.FK02Hin_KanseihinParam.All
+        Me.txtBukaCd.orgNeedHinKouseihinFlLock = FK02.FK02Hin_KanseihinParam.All
+        Me.txtBukaCd.orgNeedHinLotFl = FK02.FK02Hin_LotFlParam.All
+        Me.txtBukaCd.orgNeedHinLotLock = FK02.FK02Hin_LotFlParam.All
+        Me.txtBukaCd.orgNeedKeyDownSansyo = True
+        Me.txtBukaCd.orgNeedValidCheck = True
+        Me.txtBukaCd.orgNeedZaikoYou = False
+        Me.txtBukaCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
+        Me.txtBukaCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Buka
+        Me.txtBukaCd.Size = New System.Drawing.Size(54, 19)
+        Me.txtBukaCd.TabIndex = 2
+        Me.txtBukaCd.Text = "XXXX"
+        '
+        'Label11
+        '
+        Me.Label11.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.Label11.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label11.ForeColor = System.Drawing.Color.Black
+        Me.Label11.Location = New System.Drawing.Point(193, 1)
+        Me.Label11.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.Label11.Name = "Label11"
+        Me.Label11.Size = New System.Drawing.Size(43, 19)
+        Me.Label11.TabIndex = 63
+        Me.Label11.Text = "部課"
+        Me.Label11.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'cboJigyou
+        '
+        Me.cboJigyou.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.cboJigyou.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.cboJigyou.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.cboJigyou.DisabledForeColor = System.Drawing.Color.Black
+        Me.cboJigyou.DropDown.AllowResize = False
+        Me.cboJigyou.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboJigyou.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup
+        Me.cboJigyou.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.cboJigyou.ListDisabledItemStyle.BackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.cboJigyou.ListDisabledItemStyle.ForeColor = System.Drawing.Color.Black
+        Me.cboJigyou.ListHeaderPane.Visible = False
+        Me.cboJigyou.Location = New System.Drawing.Point(86, 1)
+        Me.cboJigyou.Name = "cboJigyou"
+        Me.cboJigyou.Padding = New System.Windows.Forms.Padding(1, 0, 1, 1)
+        Me.cboJigyou.Size = New System.Drawing.Size(95, 19)
+        Me.cboJigyou.Spin.Wrap = False
+        Me.cboJigyou.TabIndex = 0
+        '
+        'Label9
+        '
+        Me.Label9.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.Label9.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label9.ForeColor = System.Drawing.Color.Black
+        Me.Label9.Location = New System.Drawing.Point(6, 1)
+        Me.Label9.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.Label9.Name = "Label9"
+        Me.Label9.Size = New System.Drawing.Size(80, 19)
+        Me.Label9.TabIndex = 61
+        Me.Label9.Text = "事業所"
+        Me.Label9.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'pnlJoken2Line_1
+        '
+        Me.pnlJoken2Line_1.Controls.Add(Me.lblNounyuRm)
+        Me.pnlJoken2Line_1.Controls.Add(Me.txtNounyuCd)
+        Me.pnlJoken2Line_1.Controls.Add(Me.lblNounyu_Title)
+        Me.pnlJoken2Line_1.Dock = System.Windows.Forms.DockStyle.Top
+        Me.pnlJoken2Line_1.Location = New System.Drawing.Point(0, 0)
+        Me.pnlJoken2Line_1.Name = "pnlJoken2Line_1"
+        Me.pnlJoken2Line_1.Size = New System.Drawing.Size(778, 21)
+        Me.pnlJoken2Line_1.TabIndex = 1
+        '
+        'lblNounyuRm
+        '
+        Me.lblNounyuRm.BackColor = System.Drawing.Color.Transparent
+        Me.lblNounyuRm.ForeColor = System.Drawing.Color.Black
+        Me.lblNounyuRm.Location = New System.Drawing.Point(211, 1)
+        Me.lblNounyuRm.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblNounyuRm.Name = "lblNounyuRm"
+        Me.lblNounyuRm.Size = New System.Drawing.Size(150, 19)
+        Me.lblNounyuRm.TabIndex = 55
+        Me.lblNounyuRm.Text = "ＫＫＫＫＱＫＫＫＫＱ"
+        Me.lblNounyuRm.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'txtNounyuCd
+        '
+        Me.txtNounyuCd.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtNounyuCd.AllowSpace = GrapeCity.Win.Editors.AllowSpace.None
+        Me.txtNounyuCd.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtNounyuCd.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtNounyuCd.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtNounyuCd.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd
+        Me.txtNounyuCd.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup
+        Me.txtNounyuCd.Format = "Aa9#"
+        Me.txtNounyuCd.HighlightText = True
+        Me.txtNounyuCd.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtNounyuCd.Location = New System.Drawing.Point(86, 1)
+        Me.txtNounyuCd.MaxLength = 14
+        Me.txtNounyuCd.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte
+        Me.txtNounyuCd.Name = "txtNounyuCd"
+        Me.txtNounyuCd.orgInvalidCdClear = True
+        Me.txtNounyuCd.orgLabelNm1 = Nothing
+        Me.txtNounyuCd.orgLabelNm2 = Nothing
+        Me.txtNounyuCd.orgLabelRm = Me.lblNounyuRm
+        Me.txtNounyuCd.orgNeedHinKouseihinFl = FK02.FK02Hin_KanseihinParam.All
+        Me.txtNounyuCd.orgNeedHinKouseihinFlLock = FK02.FK02Hin_KanseihinParam.All
+        Me.txtNounyuCd.orgNeedHinLotFl = FK02.FK02Hin_LotFlParam.All
+        Me.txtNounyuCd.orgNeedHinLotLock = FK02.FK02Hin_LotFlParam.All
+        Me.txtNounyuCd.orgNeedKeyDownSansyo = True
+        Me.txtNounyuCd.orgNeedValidCheck = True
+        Me.txtNounyuCd.orgNeedZaikoYou = False
+        Me.txtNounyuCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
+        Me.txtNounyuCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Nounyu
+        Me.txtNounyuCd.Size = New System.Drawing.Size(125, 19)
+        Me.txtNounyuCd.TabIndex = 0
+        Me.txtNounyuCd.Text = "XXXXQXXXXQXXXX"
+        '
+        'lblNounyu_Title
+        '
+        Me.lblNounyu_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblNounyu_Title.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.lblNounyu_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblNounyu_Title.Location = New System.Drawing.Point(6, 1)
+        Me.lblNounyu_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblNounyu_Title.Name = "lblNounyu_Title"
+        Me.lblNounyu_Title.Size = New System.Drawing.Size(80, 19)
+        Me.lblNounyu_Title.TabIndex = 53
+        Me.lblNounyu_Title.Text = "納入先"
+        Me.lblNounyu_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'grpJoken1
+        '
+        Me.grpJoken1.BackColor = System.Drawing.Color.Transparent
+        Me.grpJoken1.Controls.Add(Me.pnlJoken1)
+        Me.grpJoken1.Dock = System.Windows.Forms.DockStyle.Top
+        Me.grpJoken1.Location = New System.Drawing.Point(0, 0)
+        Me.grpJoken1.Name = "grpJoken1"
+        Me.grpJoken1.Size = New System.Drawing.Size(784, 124)
+        Me.grpJoken1.TabIndex = 1
+        Me.grpJoken1.TabStop = False
+        Me.grpJoken1.Text = "検索条件"
+        '
+        'pnlJoken1
+        '
+        Me.pnlJoken1.Controls.Add(Me.lblSrsrchTop)
+        Me.pnlJoken1.Controls.Add(Me.Label5)
+        Me.pnlJoken1.Controls.Add(Me.pnlKakouFl)
+        Me.pnlJoken1.Controls.Add(Me.pnlLogData)
+        Me.pnlJoken1.Controls.Add(Me.lblLogData_Title)
+        Me.pnlJoken1.Controls.Add(Me.lblJyuNo_Title)
+        Me.pnlJoken1.Controls.Add(Me.txtJyuNo_To)
+        Me.pnlJoken1.Controls.Add(Me.lblJyuNo_Between)
+        Me.pnlJoken1.Controls.Add(Me.txtJyuNo_Fr)
+        Me.pnlJoken1.Controls.Add(Me.txtDenNo_To)
+        Me.pnlJoken1.Controls.Add(Me.Label7)
+        Me.pnlJoken1.Controls.Add(Me.txtDenNo_Fr)
+        Me.pnlJoken1.Controls.Add(Me.pnlSortOrder)
+        Me.pnlJoken1.Controls.Add(Me.pnlSortField)
+        Me.pnlJoken1.Controls.Add(Me.btnSearch)
+        Me.pnlJoken1.Controls.Add(Me.txtDenYmd_To)
+        Me.pnlJoken1.Controls.Add(Me.Label6)
+        Me.pnlJoken1.Controls.Add(Me.txtDenYmd_Fr)
+        Me.pnlJoken1.Controls.Add(Me.Label3)
+        Me.pnlJoken1.Controls.Add(Me.Label2)
+        Me.pnlJoken1.Controls.Add(Me.lblSirskRm)
+        Me.pnlJoken1.Controls.Add(Me.txtSirskCd)
+        Me.pnlJoken1.Controls.Add(Me.Label1)
+        Me.pnlJoken1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.pnlJoken1.Location = New System.Drawing.Point(3, 16)
+        Me.pnlJoken1.Name = "pnlJoken1"
+        Me.pnlJoken1.Size = New System.Drawing.Size(778, 105)
+        Me.pnlJoken1.TabIndex = 0
+        '
+        'lblSrsrchTop
+        '
+        Me.lblSrsrchTop.AutoSize = True
+        Me.lblSrsrchTop.Location = New System.Drawing.Point(606, 85)
+        Me.lblSrsrchTop.Name = "lblSrsrchTop"
+        Me.lblSrsrchTop.Size = New System.Drawing.Size(168, 13)
+        Me.lblSrsrchTop.TabIndex = 183
+        Me.lblSrsrchTop.Text = "上位999999999件を抜粋中"
+        '
+        'Label5
+        '
+        Me.Label5.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.Label5.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label5.ForeColor = System.Drawing.Color.Black
+        Me.Label5.Location = New System.Drawing.Point(275, 22)
+        Me.Label5.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.Label5.Name = "Label5"
+        Me.Label5.Size = New System.Drawing.Size(95, 19)
+        Me.Label5.TabIndex = 9
+        Me.Label5.Text = "加工区分"
+        Me.Label5.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'pnlKakouFl
+        '
+        Me.pnlKakouFl.BackColor = System.Drawing.Color.Transparent
+        Me.pnlKakouFl.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.pnlKakouFl.Controls.Add(Me.radKakouFl_Any)
+        Me.pnlKakouFl.Controls.Add(Me.radKakouFl_Jisseki)
+        Me.pnlKakouFl.Controls.Add(Me.radKakouFl_Irai)
+        Me.pnlKakouFl.Location = New System.Drawing.Point(370, 22)
+        Me.pnlKakouFl.Name = "pnlKakouFl"
+        Me.pnlKakouFl.Size = New System.Drawing.Size(210, 19)
+        Me.pnlKakouFl.TabIndex = 3
+        '
+        'radKakouFl_Any
+        '
+        Me.radKakouFl_Any.AutoSize = True
+        Me.radKakouFl_Any.Checked = True
+        Me.radKakouFl_Any.Location = New System.Drawing.Point(4, 0)
+        Me.radKakouFl_Any.Name = "radKakouFl_Any"
+        Me.radKakouFl_Any.Size = New System.Drawing.Size(53, 17)
+        Me.radKakouFl_Any.TabIndex = 0
+        Me.radKakouFl_Any.TabStop = True
+        Me.radKakouFl_Any.Text = "全て"
+        Me.radKakouFl_Any.UseVisualStyleBackColor = True
+        '
+        'radKakouFl_Jisseki
+        '
+        Me.radKakouFl_Jisseki.AutoSize = True
+        Me.radKakouFl_Jisseki.Location = New System.Drawing.Point(136, 0)
+        Me.radKakouFl_Jisseki.Name = "radKakouFl_Jisseki"
+        Me.radKakouFl_Jisseki.Size = New System.Drawing.Size(53, 17)
+        Me.radKakouFl_Jisseki.TabIndex = 2
+        Me.radKakouFl_Jisseki.Text = "実績"
+        Me.radKakouFl_Jisseki.UseVisualStyleBackColor = True
+        '
+        'radKakouFl_Irai
+        '
+        Me.radKakouFl_Irai.AutoSize = True
+        Me.radKakouFl_Irai.Location = New System.Drawing.Point(63, 0)
+        Me.radKakouFl_Irai.Name = "radKakouFl_Irai"
+        Me.radKakouFl_Irai.Size = New System.Drawing.Size(53, 17)
+        Me.radKakouFl_Irai.TabIndex = 1
+        Me.radKakouFl_Irai.Text = "依頼"
+        Me.radKakouFl_Irai.UseVisualStyleBackColor = True
+        '
+        'pnlLogData
+        '
+        Me.pnlLogData.BackColor = System.Drawing.Color.Transparent
+        Me.pnlLogData.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.pnlLogData.Controls.Add(Me.radLogData_Declude)
+        Me.pnlLogData.Controls.Add(Me.radLogData_Include)
+        Me.pnlLogData.Location = New System.Drawing.Point(451, 1)
+        Me.pnlLogData.Name = "pnlLogData"
+        Me.pnlLogData.Size = New System.Drawing.Size(160, 19)
+        Me.pnlLogData.TabIndex = 4
+        '
+        'radLogData_Declude
+        '
+        Me.radLogData_Declude.AutoSize = True
+        Me.radLogData_Declude.Checked = True
+        Me.radLogData_Declude.Location = New System.Drawing.Point(74, 0)
+        Me.radLogData_Declude.Name = "radLogData_Declude"
+        Me.radLogData_Declude.Size = New System.Drawing.Size(81, 17)
+        Me.radLogData_Declude.TabIndex = 1
+        Me.radLogData_Declude.TabStop = True
+        Me.radLogData_Declude.Text = "含めない"
+        Me.radLogData_Declude.UseVisualStyleBackColor = True
+        '
+        'radLogData_Include
+        '
+        Me.radLogData_Include.AutoSize = True
+        Me.radLogData_Include.Location = New System.Drawing.Point(3, 0)
+        Me.radLogData_Include.Name = "radLogData_Include"
+        Me.radLogData_Include.Size = New System.Drawing.Size(67, 17)
+        Me.radLogData_Include.TabIndex = 0
+        Me.radLogData_Include.Text = "含める"
+        Me.radLogData_Include.UseVisualStyleBackColor = True
+        '
+        'lblLogData_Title
+        '
+        Me.lblLogData_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblLogData_Title.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.lblLogData_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblLogData_Title.Location = New System.Drawing.Point(371, 1)
+        Me.lblLogData_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblLogData_Title.Name = "lblLogData_Title"
+        Me.lblLogData_Title.Size = New System.Drawing.Size(80, 19)
+        Me.lblLogData_Title.TabIndex = 3
+        Me.lblLogData_Title.Text = "削除伝票"
+        Me.lblLogData_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'lblJyuNo_Title
+        '
+        Me.lblJyuNo_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblJyuNo_Title.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.lblJyuNo_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblJyuNo_Title.Location = New System.Drawing.Point(6, 64)
+        Me.lblJyuNo_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblJyuNo_Title.Name = "lblJyuNo_Title"
+        Me.lblJyuNo_Title.Size = New System.Drawing.Size(80, 19)
+        Me.lblJyuNo_Title.TabIndex = 21
+        Me.lblJyuNo_Title.Text = "受注No"
+        Me.lblJyuNo_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'txtJyuNo_To
+        '
+        Me.txtJyuNo_To.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtJyuNo_To.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.Cut
+        Me.txtJyuNo_To.AllowSpace = GrapeCity.Win.Editors.AllowSpace.None
+        Me.txtJyuNo_To.ContentAlignment = System.Drawing.ContentAlignment.MiddleRight
+        Me.txtJyuNo_To.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtJyuNo_To.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtJyuNo_To.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd
+        Me.txtJyuNo_To.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup
+        Me.txtJyuNo_To.Format = "Aa9"
+        Me.txtJyuNo_To.HighlightText = True
+        Me.txtJyuNo_To.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtJyuNo_To.Location = New System.Drawing.Point(193, 64)
+        Me.txtJyuNo_To.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.txtJyuNo_To.MaxLength = 9
+        Me.txtJyuNo_To.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte
+        Me.txtJyuNo_To.Name = "txtJyuNo_To"
+        Me.txtJyuNo_To.Size = New System.Drawing.Size(74, 19)
+        Me.txtJyuNo_To.TabIndex = 7
+        Me.txtJyuNo_To.Text = "XXXXQXXXX"
+        '
+        'lblJyuNo_Between
+        '
+        Me.lblJyuNo_Between.BackColor = System.Drawing.Color.Transparent
+        Me.lblJyuNo_Between.ForeColor = System.Drawing.Color.Black
+        Me.lblJyuNo_Between.Location = New System.Drawing.Point(168, 63)
+        Me.lblJyuNo_Between.Name = "lblJyuNo_Between"
+        Me.lblJyuNo_Between.Size = New System.Drawing.Size(20, 21)
+        Me.lblJyuNo_Between.TabIndex = 23
+        Me.lblJyuNo_Between.Text = "～"
+        Me.lblJyuNo_Between.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'txtJyuNo_Fr
+        '
+        Me.txtJyuNo_Fr.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtJyuNo_Fr.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.Cut
+        Me.txtJyuNo_Fr.AllowSpace = GrapeCity.Win.Editors.AllowSpace.None
+        Me.txtJyuNo_Fr.ContentAlignment = System.Drawing.ContentAlignment.MiddleRight
+        Me.txtJyuNo_Fr.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtJyuNo_Fr.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtJyuNo_Fr.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd
+        Me.txtJyuNo_Fr.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup
+        Me.txtJyuNo_Fr.Format = "Aa9"
+        Me.txtJyuNo_Fr.HighlightText = True
+        Me.txtJyuNo_Fr.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtJyuNo_Fr.Location = New System.Drawing.Point(86, 64)
+        Me.txtJyuNo_Fr.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.txtJyuNo_Fr.MaxLength = 9
+        Me.txtJyuNo_Fr.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte
+        Me.txtJyuNo_Fr.Name = "txtJyuNo_Fr"
+        Me.txtJyuNo_Fr.Size = New System.Drawing.Size(74, 19)
+        Me.txtJyuNo_Fr.TabIndex = 6
+        Me.txtJyuNo_Fr.Text = "XXXXQXXXX"
+        '
+        'txtDenNo_To
+        '
+        Me.txtDenNo_To.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtDenNo_To.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.Cut
+        Me.txtDenNo_To.AllowSpace = GrapeCity.Win.Editors.AllowSpace.None
+        Me.txtDenNo_To.ContentAlignment = System.Drawing.ContentAlignment.MiddleRight
+        Me.txtDenNo_To.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtDenNo_To.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtDenNo_To.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd
+        Me.txtDenNo_To.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup
+        Me.txtDenNo_To.Format = "9"
+        Me.txtDenNo_To.HighlightText = True
+        Me.txtDenNo_To.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtDenNo_To.Location = New System.Drawing.Point(193, 22)
+        Me.txtDenNo_To.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.txtDenNo_To.MaxLength = 9
+        Me.txtDenNo_To.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte
+        Me.txtDenNo_To.Name = "txtDenNo_To"
+        Me.txtDenNo_To.Size = New System.Drawing.Size(74, 19)
+        Me.txtDenNo_To.TabIndex = 2
+        Me.txtDenNo_To.Text = "999999999"
+        '
+        'Label7
+        '
+        Me.Label7.BackColor = System.Drawing.Color.Transparent
+        Me.Label7.ForeColor = System.Drawing.Color.Black
+        Me.Label7.Location = New System.Drawing.Point(168, 21)
+        Me.Label7.Name = "Label7"
+        Me.Label7.Size = New System.Drawing.Size(20, 21)
+        Me.Label7.TabIndex = 7
+        Me.Label7.Text = "～"
+        Me.Label7.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'txtDenNo_Fr
+        '
+        Me.txtDenNo_Fr.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtDenNo_Fr.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.Cut
+        Me.txtDenNo_Fr.AllowSpace = GrapeCity.Win.Editors.AllowSpace.None
+        Me.txtDenNo_Fr.ContentAlignment = System.Drawing.ContentAlignment.MiddleRight
+        Me.txtDenNo_Fr.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtDenNo_Fr.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtDenNo_Fr.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd
+        Me.txtDenNo_Fr.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup
+        Me.txtDenNo_Fr.Format = "9"
+        Me.txtDenNo_Fr.HighlightText = True
+        Me.txtDenNo_Fr.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtDenNo_Fr.Location = New System.Drawing.Point(86, 22)
+        Me.txtDenNo_Fr.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.txtDenNo_Fr.MaxLength = 9
+        Me.txtDenNo_Fr.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte
+        Me.txtDenNo_Fr.Name = "txtDenNo_Fr"
+        Me.txtDenNo_Fr.Size = New System.Drawing.Size(74, 19)
+        Me.txtDenNo_Fr.TabIndex = 1
+        Me.txtDenNo_Fr.Text = "999999999"
+        '
+        'pnlSortOrder
+        '
+        Me.pnlSortOrder.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.pnlSortOrder.BackColor = System.Drawing.Color.Transparent
+        Me.pnlSortOrder.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.pnlSortOrder.Controls.Add(Me.radSortOrder_Asc)
+        Me.pnlSortOrder.Controls.Add(Me.radSortOrder_Desc)
+        Me.pnlSortOrder.Location = New System.Drawing.Point(613, 62)
+        Me.pnlSortOrder.Name = "pnlSortOrder"
+        Me.pnlSortOrder.Size = New System.Drawing.Size(161, 19)
+        Me.pnlSortOrder.TabIndex = 10
+        '
+        'radSortOrder_Asc
+        '
+        Me.radSortOrder_Asc.AutoSize = True
+        Me.radSortOrder_Asc.Location = New System.Drawing.Point(84, 0)
+        Me.radSortOrder_Asc.Name = "radSortOrder_Asc"
+        Me.radSortOrder_Asc.Size = New System.Drawing.Size(53, 17)
+        Me.radSortOrder_Asc.TabIndex = 1
+        Me.radSortOrder_Asc.Text = "昇順"
+        Me.radSortOrder_Asc.UseVisualStyleBackColor = True
+        '
+        'radSortOrder_Desc
+        '
+        Me.radSortOrder_Desc.AutoSize = True
+        Me.radSortOrder_Desc.Checked = True
+        Me.radSortOrder_Desc.Location = New System.Drawing.Point(3, 0)
+        Me.radSortOrder_Desc.Name = "radSortOrder_Desc"
+        Me.radSortOrder_Desc.Size = New System.Drawing.Size(53, 17)
+        Me.radSortOrder_Desc.TabIndex = 0
+        Me.radSortOrder_Desc.TabStop = True
+        Me.radSortOrder_Desc.Text = "降順"
+        Me.radSortOrder_Desc.UseVisualStyleBackColor = True
+        '
+        'pnlSortField
+        '
+        Me.pnlSortField.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.pnlSortField.BackColor = System.Drawing.Color.Transparent
+        Me.pnlSortField.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.pnlSortField.Controls.Add(Me.radSortField_DenNo)
+        Me.pnlSortField.Controls.Add(Me.radSortField_DenYmd)
+        Me.pnlSortField.Location = New System.Drawing.Point(613, 27)
+        Me.pnlSortField.Name = "pnlSortField"
+        Me.pnlSortField.Size = New System.Drawing.Size(161, 36)
+        Me.pnlSortField.TabIndex = 9
+        '
+        'radSortField_DenNo
+        '
+        Me.radSortField_DenNo.AutoSize = True
+        Me.radSortField_DenNo.Location = New System.Drawing.Point(3, 16)
+        Me.radSortField_DenNo.Name = "radSortField_DenNo"
+        Me.radSortField_DenNo.Size = New System.Drawing.Size(81, 17)
+        Me.radSortField_DenNo.TabIndex = 1
+        Me.radSortField_DenNo.Text = "伝票No順"
+        Me.radSortField_DenNo.UseVisualStyleBackColor = True
+        '
+        'radSortField_DenYmd
+        '
+        Me.radSortField_DenYmd.AutoSize = True
+        Me.radSortField_DenYmd.Checked = True
+        Me.radSortField_DenYmd.Location = New System.Drawing.Point(3, 0)
+        Me.radSortField_DenYmd.Name = "radSortField_DenYmd"
+        Me.radSortField_DenYmd.Size = New System.Drawing.Size(151, 17)
+        Me.radSortField_DenYmd.TabIndex = 0
+        Me.radSortField_DenYmd.TabStop = True
+        Me.radSortField_DenYmd.Text = "伝票日付・伝票No順"
+        Me.radSortField_DenYmd.UseVisualStyleBackColor = True
+        '
+        'btnSearch
+        '
+        Me.btnSearch.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnSearch.BackColor = System.Drawing.Color.FromArgb(CType(CType(51, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer))
+        Me.btnSearch.ForeColor = System.Drawing.Color.White
+        Me.btnSearch.Location = New System.Drawing.Point(640, 1)
+        Me.btnSearch.Name = "btnSearch"
+        Me.btnSearch.Size = New System.Drawing.Size(135, 22)
+        Me.btnSearch.TabIndex = 8
+        Me.btnSearch.Text = "検索(F1)"
+        Me.btnSearch.UseVisualStyleBackColor = False
+        '
+        'txtDenYmd_To
+        '
+        Me.txtDenYmd_To.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtDenYmd_To.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtDenYmd_To.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtDenYmd_To.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtDenYmd_To.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup
+        Me.txtDenYmd_To.HighlightText = GrapeCity.Win.Editors.HighlightText.All
+        Me.txtDenYmd_To.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtDenYmd_To.Location = New System.Drawing.Point(211, 43)
+        Me.txtDenYmd_To.Name = "txtDenYmd_To"
+        Me.txtDenYmd_To.orgInvalidValueAction = GrapeCity.Win.Editors.ValueProcessOption.DisplayEmpty
+        Me.txtDenYmd_To.orgMaxValue = "9999/12/31"
+        Me.txtDenYmd_To.orgMinValue = "0001/01/01"
+        Me.txtDenYmd_To.PromptChar = Global.Microsoft.VisualBasic.ChrW(32)
+        Me.txtDenYmd_To.Size = New System.Drawing.Size(95, 19)
+        Me.txtDenYmd_To.TabIndex = 5
+        Me.txtDenYmd_To.Value = New Date(2010, 6, 11, 12, 0, 0, 0)
+        '
+        'Label6
+        '
+        Me.Label6.BackColor = System.Drawing.Color.Transparent
+        Me.Label6.ForeColor = System.Drawing.Color.Black
+        Me.Label6.Location = New System.Drawing.Point(187, 43)
+        Me.Label6.Name = "Label6"
+        Me.Label6.Size = New System.Drawing.Size(20, 21)
+        Me.Label6.TabIndex = 13
+        Me.Label6.Text = "～"
+        Me.Label6.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'txtDenYmd_Fr
+        '
+        Me.txtDenYmd_Fr.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtDenYmd_Fr.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtDenYmd_Fr.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtDenYmd_Fr.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtDenYmd_Fr.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup
+        Me.txtDenYmd_Fr.HighlightText = GrapeCity.Win.Editors.HighlightText.All
+        Me.txtDenYmd_Fr.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtDenYmd_Fr.Location = New System.Drawing.Point(86, 43)
+        Me.txtDenYmd_Fr.Name = "txtDenYmd_Fr"
+        Me.txtDenYmd_Fr.orgInvalidValueAction = GrapeCity.Win.Editors.ValueProcessOption.DisplayEmpty
+        Me.txtDenYmd_Fr.orgMaxValue = "9999/12/31"
+        Me.txtDenYmd_Fr.orgMinValue = "0001/01/01"
+        Me.txtDenYmd_Fr.PromptChar = Global.Microsoft.VisualBasic.ChrW(32)
+        Me.txtDenYmd_Fr.Size = New System.Drawing.Size(95, 19)
+        Me.txtDenYmd_Fr.TabIndex = 4
+        Me.txtDenYmd_Fr.Value = New Date(2010, 6, 11, 12, 0, 0, 0)
+        '
+        'Label3
+        '
+        Me.Label3.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.Label3.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label3.ForeColor = System.Drawing.Color.Black
+        Me.Label3.Location = New System.Drawing.Point(6, 43)
+        Me.Label3.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.Label3.Name = "Label3"
+        Me.Label3.Size = New System.Drawing.Size(80, 19)
+        Me.Label3.TabIndex = 11
+        Me.Label3.Text = "伝票日付"
+        Me.Label3.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'Label2
+        '
+        Me.Label2.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.Label2.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label2.ForeColor = System.Drawing.Color.Black
+        Me.Label2.Location = New System.Drawing.Point(6, 22)
+        Me.Label2.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(80, 19)
+        Me.Label2.TabIndex = 5
+        Me.Label2.Text = "伝票No"
+        Me.Label2.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'lblSirskRm
+        '
+        Me.lblSirskRm.BackColor = System.Drawing.Color.Transparent
+        Me.lblSirskRm.ForeColor = System.Drawing.Color.Black
+        Me.lblSirskRm.Location = New System.Drawing.Point(211, 1)
+        Me.lblSirskRm.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblSirskRm.Name = "lblSirskRm"
+        Me.lblSirskRm.Size = New System.Drawing.Size(150, 19)
+        Me.lblSirskRm.TabIndex = 2
+        Me.lblSirskRm.Text = "ＫＫＫＫＱＫＫＫＫＱ"
+        Me.lblSirskRm.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'txtSirskCd
+        '
+        Me.txtSirskCd.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtSirskCd.AllowSpace = GrapeCity.Win.Editors.AllowSpace.None
+        Me.txtSirskCd.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtSirskCd.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtSirskCd.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtSirskCd.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd
+        Me.txtSirskCd.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup
+        Me.txtSirskCd.Format = "Aa9#"
+        Me.txtSirskCd.HighlightText = True
+        Me.txtSirskCd.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtSirskCd.Location = New System.Drawing.Point(86, 1)
+        Me.txtSirskCd.MaxLength = 14
+        Me.txtSirskCd.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte
+        Me.txtSirskCd.Name = "txtSirskCd"
+        Me.txtSirskCd.orgInvalidCdClear = True
+        Me.txtSirskCd.orgLabelNm1 = Nothing
+        Me.txtSirskCd.orgLabelNm2 = Nothing
+        Me.txtSirskCd.orgLabelRm = Me.lblSirskRm
+        Me.txtSirskCd.orgNeedHinKouseihinFl = FK02.FK02Hin_KanseihinParam.All
+        Me.txtSirskCd.orgNeedHinKouseihinFlLock = FK02.FK02Hin_KanseihinParam.All
+        Me.txtSirskCd.orgNeedHinLotFl = FK02.FK02Hin_LotFlParam.All
+        Me.txtSirskCd.orgNeedHinLotLock = FK02.FK02Hin_LotFlParam.All
+        Me.txtSirskCd.orgNeedKeyDownSansyo = True
+        Me.txtSirskCd.orgNeedValidCheck = True
+        Me.txtSirskCd.orgNeedZaikoYou = False
+        Me.txtSirskCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
+        Me.txtSirskCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Sirsk
+        Me.txtSirskCd.Size = New System.Drawing.Size(125, 19)
+        Me.txtSirskCd.TabIndex = 0
+        Me.txtSirskCd.Text = "XXXXQXXXXQXXXX"
+        '
+        'Label1
+        '
+        Me.Label1.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.Label1.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label1.ForeColor = System.Drawing.Color.Black
+        Me.Label1.Location = New System.Drawing.Point(6, 1)
+        Me.Label1.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(80, 19)
+        Me.Label1.TabIndex = 0
+        Me.Label1.Text = "加工先"
+        Me.Label1.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'btnJokenInit
+        '
+        Me.btnJokenInit.BackColor = System.Drawing.Color.FromArgb(CType(CType(51, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer))
+        Me.btnJokenInit.ForeColor = System.Drawing.Color.White
+        Me.btnJokenInit.Location = New System.Drawing.Point(316, 62)
+        Me.btnJokenInit.Name = "btnJokenInit"
+        Me.btnJokenInit.Size = New System.Drawing.Size(135, 22)
+        Me.btnJokenInit.TabIndex = 184
+        Me.btnJokenInit.Text = "条件初期化(&I)"
+        Me.btnJokenInit.UseVisualStyleBackColor = False
+        '
+        'FRM_FK03_MAC
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(7.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.BackColor = System.Drawing.Color.FromArgb(CType(CType(240, Byte), Integer), CType(CType(245, Byte), Integer), CType(CType(240, Byte), Integer))
+        Me.ClientSize = New System.Drawing.Size(784, 669)
+        Me.Controls.Add(Me.pnl1)
+        Me.Controls.Add(Me.pnlTitle)
+        Me.Controls.Add(Me.tlpFoot)
+        Me.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.KeyPreview = True
+        Me.MinimizeBox = False
+        Me.MinimumSize = New System.Drawing.Size(800, 480)
+        Me.Name = "FRM_FK03_MAC"
+        Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
+        Me.Text = C_GAMEN_NAME
+        Me.tlpFoot.ResumeLayout(False)
+        Me.pnlTitle.ResumeLayout(False)
+        Me.pnl1.ResumeLayout(False)
+        Me.grpKekka.ResumeLayout(False)
+        CType(Me.spd1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.spd1_Main, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.grpJoken2.ResumeLayout(False)
+        Me.pnlJoken2.ResumeLayout(False)
+        Me.Panel1.ResumeLayout(False)
+        CType(Me.txtInpmanCd, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.pnlJoken2Line_10.ResumeLayout(False)
+        CType(Me.txtBikou_Like, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.pnlJoken2Line_9.ResumeLayout(False)
+        CType(Me.txtHinBnrCd5, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtHinBnrCd6, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtHinBnrCd4, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.pnlJoken2Line_8.ResumeLayout(False)
+        CType(Me.txtHinBnrCd2, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtHinBnrCd3, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtHinBnrCd1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.pnlJoken2Line_7.ResumeLayout(False)
+        CType(Me.txtFinYmd_To, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtNoukiYmd_To, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtNoukiYmd_Fr, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtFinYmd_Fr, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.pnlJoken2Line_6.ResumeLayout(False)
+        CType(Me.txtSunpou4_To, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtSunpou4_Fr, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.pnlJoken2Line_5.ResumeLayout(False)
+        CType(Me.txtSunpou2_To, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtSunpou2_Fr, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtSunpou1_To, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtSunpou1_Fr, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.pnlJoken2Line_4.ResumeLayout(False)
+        CType(Me.txtHinNm_Like, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtHinCd, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.pnlJoken2Line_3.ResumeLayout(False)
+        Me.pnlJoken2Line_3.PerformLayout()
+        CType(Me.txtKakousyucd, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.pnlJoken2Line_2.ResumeLayout(False)
+        CType(Me.txtTanCd, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtBukaCd, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.cboJigyou, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.pnlJoken2Line_1.ResumeLayout(False)
+        CType(Me.txtNounyuCd, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.grpJoken1.ResumeLayout(False)
+        Me.pnlJoken1.ResumeLayout(False)
+        Me.pnlJoken1.PerformLayout()
+        Me.pnlKakouFl.ResumeLayout(False)
+        Me.pnlKakouFl.PerformLayout()
+        Me.pnlLogData.ResumeLayout(False)
+        Me.pnlLogData.PerformLayout()
+        CType(Me.txtJyuNo_To, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtJyuNo_Fr, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtDenNo_To, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtDenNo_Fr, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.pnlSortOrder.ResumeLayout(False)
+        Me.pnlSortOrder.PerformLayout()
+        Me.pnlSortField.ResumeLayout(False)
+        Me.pnlSortField.PerformLayout()
+        CType(Me.txtDenYmd_To, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtDenYmd_Fr, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtSirskCd, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+
+    End Sub
+
+End Class

@@ -1,0 +1,65 @@
+Partial Class SlipSearchForm
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents tlpFoot As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents btnSelect As System.Windows.Forms.Button
+    Friend WithEvents btnCancel As System.Windows.Forms.Button
+    Friend WithEvents pnlTitle As System.Windows.Forms.Panel
+    Friend WithEvents pnl1 As System.Windows.Forms.Panel
+    Friend WithEvents Ani_ProgressRev1 As Ani_ProgressRev
+
+    Friend WithEvents grpJoken1 As System.Windows.Forms.GroupBox
+    Friend WithEvents pnlJoken1 As System.Windows.Forms.Panel
+    Friend WithEvents grpJoken2 As System.Windows.Forms.GroupBox
+    Friend WithEvents pnlJoken2 As System.Windows.Forms.Panel
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents txtDenNo_To As Ctl_GcColorText
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents txtDenNo_Fr As Ctl_GcColorText
+    Friend WithEvents txtNshYmd_Fr As Ctl_GcColorDate
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents txtNshYmd_To As Ctl_GcColorDate
+    Friend WithEvents btnSearch As System.Windows.Forms.Button
+    Friend WithEvents pnlSortField As System.Windows.Forms.Panel
+    Friend WithEvents pnlSortOrder As System.Windows.Forms.Panel
+    Friend WithEvents btnSyousai As System.Windows.Forms.Button
+    Friend WithEvents btnAll As System.Windows.Forms.Button
+    Friend WithEvents btnNone As System.Windows.Forms.Button
+    Friend WithEvents btnDenpyo As System.Windows.Forms.Button
+    Friend WithEvents grpKekka As System.Windows.Forms.GroupBox
+    Friend WithEvents spd1 As FarPoint.Win.Spread.FpSpread
+    Friend WithEvents spd1_Main As FarPoint.Win.Spread.SheetView
+    Friend WithEvents pnlJoken2Line_2 As System.Windows.Forms.Panel
+    Friend WithEvents pnlJoken2Line_1 As System.Windows.Forms.Panel
+    Friend WithEvents lblTanRm As System.Windows.Forms.Label
+    Friend WithEvents txtTanCd As Ctl_GcCdBox
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents lblBukaRm As System.Windows.Forms.Label
+    Friend WithEvents txtBukaCd As Ctl_GcCdBox
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents cboJigyou As Ctl_GcColorCombo
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents pnlJoken2Line_7 As System.Windows.Forms.Panel
+    Friend WithEvents lblInpmanRm As System.Windows.Forms.Label
+    Friend WithEvents txtInpmanCd As Ctl_GcCdBox
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents pnlJoken2Line_6 As System.Windows.Forms.Panel
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents txtBikou_Like As Ctl_GcColorText
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents pnlJoken2Line_3 As System.Windows.Forms.Panel
+    Friend WithEvents lblHinRm As System.Windows.Forms.Label
+    Friend WithEvents txtHinCd As Ctl_GcCdBox
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents lblTekiNm_Fukumu As System.Windows.Forms.Label
+    Friend WithEvents txtTekiNm_Like As Ctl_GcColorText
+    Friend WithEvents lblTekiNm_Title As System.Windows.Forms.Label
+    Friend WithEvents radSortOrder_Desc As Ctl_ColorRadio
+    Friend WithEvents radSortField_DenNo As Ctl_ColorRadio
+    Friend WithEvents radSortField_DenYmd As Ctl_ColorRadio
+    Friend WithEvents radSortOrder_Asc As Ctl_ColorRadio
+    Friend WithEvents bgwKnsk As System.ComponentModel.BackgroundWorker
+    Friend WithEvents bgwKick As System.ComponentModel.BackgroundWorker
+End Class

@@ -1,0 +1,4 @@
+Option Explicit On
+Partial Public Class FK20Menu_Zaiko
+
+End Class

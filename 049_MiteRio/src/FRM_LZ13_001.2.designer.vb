@@ -1,0 +1,54 @@
+Partial Class FRM_LZ13_001
+    Inherits MiteRio.FRM_COM01_001
+
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents cboTyohyo As Ctl_GcColorCombo
+    Friend WithEvents spdMain As FarPoint.Win.Spread.FpSpread
+    Friend WithEvents btnSyosai As System.Windows.Forms.Button
+    Friend WithEvents btnSearch As System.Windows.Forms.Button
+    Friend WithEvents chkPreview As Ctl_ColorCheck
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents txtKikan As Ctl_GcColorDate
+    Friend WithEvents spdMain_Sheet1 As FarPoint.Win.Spread.SheetView
+    Friend WithEvents ViewerControl1 As AdvanceSoftware.VBReport.ViewerControl
+    Friend WithEvents XlsxReport1 As AdvanceSoftware.VBReport.CellReport
+    Friend WithEvents GcShortcut1 As GrapeCity.Win.Editors.GcShortcut
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents txtSunpou4_To As Ctl_GcColorNum
+    Friend WithEvents DropDownButton1 As GrapeCity.Win.Editors.DropDownButton
+    Friend WithEvents txtSunpou3_To As Ctl_GcColorNum
+    Friend WithEvents DropDownButton2 As GrapeCity.Win.Editors.DropDownButton
+    Friend WithEvents txtSunpou2_To As Ctl_GcColorNum
+    Friend WithEvents DropDownButton3 As GrapeCity.Win.Editors.DropDownButton
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents lblSunpou3_To_Title As System.Windows.Forms.Label
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents txtSunpou1_To As Ctl_GcColorNum
+    Friend WithEvents DropDownButton4 As GrapeCity.Win.Editors.DropDownButton
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents txtSunpou4_Fr As Ctl_GcColorNum
+    Friend WithEvents DropDownButton34 As GrapeCity.Win.Editors.DropDownButton
+    Friend WithEvents txtSunpou3_Fr As Ctl_GcColorNum
+    Friend WithEvents DropDownButton33 As GrapeCity.Win.Editors.DropDownButton
+    Friend WithEvents txtSunpou2_Fr As Ctl_GcColorNum
+    Friend WithEvents DropDownButton32 As GrapeCity.Win.Editors.DropDownButton
+    Friend WithEvents Label58 As System.Windows.Forms.Label
+    Friend WithEvents lblSunpou3_Fr_Title As System.Windows.Forms.Label
+    Friend WithEvents Label56 As System.Windows.Forms.Label
+    Friend WithEvents txtSunpou1_Fr As Ctl_GcColorNum
+    Friend WithEvents DropDownButton31 As GrapeCity.Win.Editors.DropDownButton
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label59 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents lblHinRmTo As System.Windows.Forms.Label
+    Friend WithEvents lblHinRmFr As System.Windows.Forms.Label
+    Friend WithEvents txtHinCdTo As Ctl_GcCdBox
+    Friend WithEvents txtHinCdFr As Ctl_GcCdBox
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents pnlHazai As System.Windows.Forms.Panel
+    Friend WithEvents ChbHazai As Ctl_ColorCheck
+    Friend WithEvents ChbTeijyaku As Ctl_ColorCheck
+End Class

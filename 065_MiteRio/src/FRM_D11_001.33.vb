@@ -1,0 +1,296 @@
+Option Strict Off
+Option Explicit On
+
+Imports FarPoint.Win.Spread
+Imports FarPoint.Win.Spread.CellType
+
+Partial Public Class FRM_D11_001
+	Inherits MiteRio.FRM_COM01_001
+
+	'************************************************************************************************
+	'関数名    : SpdInput_On_HinCd_Input
+	'機能      : 該当行の項目に対して初期値を設定する
+	'返り値    : なし
+	'************************************************************************************************
+	Private Sub SpdInput_On_HinCd_Input(ByVal PI_FirstRow As Integer, ByVal PI_HinStruct As FK02.gtypHin_Rec, Optional ByVal PI_RefreshTotal As Boolean = True)
+		' Stays empty unless an exception is caught. The Finally block shows a message only when
+		' this holds text.
+		Dim WW_Ret As String = ""
+		Dim WW_Denku As String
+		Dim WW_DenkuIdx As Integer
+		Dim WW_Kazei As String
+		Dim WW_HinsyuIdx As Integer
+		Dim WW_KazeiIdx As Integer
+		Dim WW_KazeiRitu As Integer
+		Dim WW_SuVal As Decimal = 0
+		Dim WW_JuVal As Decimal = 0
+		Dim WW_Jur As Decimal = 0
+		Dim WW_LotVal As Decimal = 0
+
+		Dim WW_UTank As Decimal = 0		'出荷単価
+		Dim WW_KTank As Decimal = 0		'時価単価
+		Dim WW_ZTank As Decimal = 0		'在庫単価
+		Dim WW_STank As Decimal = 0		'先入先出単価
+		Dim WW_GenTank_S As Decimal = 0	'原単価（数量計算）
+		Dim WW_GenTank_J As Decimal = 0	'原単価（重量計算）
+
+		Try
+
+			'伝区を退避（伝区別取得のため）
+            With m_SpdInfo
+                Dim WW_CutKbn As FKDef.genmCutTnkKbn
+                ' The slip type is read from the 板取情報 cell of this line. It picks the sign factors
+                ' from m_DenkuUri and decides later which prices are filled.
+                WW_Denku = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(gColNo_板取情報).Dan, .Fld(gColNo_板取情報).Retu)
+                WW_DenkuIdx = FK07.FK07_GetDenkuIdx(m_DenkuUri, WW_Denku)
+                ' Quantity and weight are read before any cell of the line is overwritten. The
+                ' sign is reapplied to the quantity, and the weight goes into the weight
+                ' calculation.
+                WW_SuVal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_数量).Dan, .Fld(gColNo_数量).Retu)
+                WW_Jur = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_重量).Dan, .Fld(gColNo_重量).Retu)
+
+                '課税区分を退避（課税・非課税処理の判断のため）
+                WW_Kazei = Trim(PI_HinStruct.KAZEI_URICD)
+                ' The tax rate is looked up for the product's sales tax code as of the tax base
+                ' date, so the same code can give different rates on different slips.
+                WW_KazeiRitu = MDL_FK14.FK14_GetZeirit(m_KazeiAll, WW_Kazei, m_KjnDate.TaxKjnYmd) '************** 消費税変更対応  **************
+
+                ' The cut price kind is read from the grid, not the product record. When it is
+                ' CutOnly, the sale price forced later is 0.
+                WW_CutKbn = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(gColNo_カット単価区分).Dan, .Fld(gColNo_カット単価区分).Retu)
+
+                '入力伝票摘要１
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_伝摘要１).Dan, .Fld(gColNo_伝摘要１).Retu, PI_HinStruct.SUNPOU_1)
+                '入力伝票摘要２
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_伝摘要２).Dan, .Fld(gColNo_伝摘要２).Retu, PI_HinStruct.SUNPOU_2)
+                '入力伝票摘要３
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_伝摘要３).Dan, .Fld(gColNo_伝摘要３).Retu, PI_HinStruct.SUNPOU_3)
+                '入力伝票摘要４
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_伝摘要４).Dan, .Fld(gColNo_伝摘要４).Retu, PI_HinStruct.SUNPOU_4)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_伝摘要1数量).Dan, .Fld(gColNo_伝摘要1数量).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_伝摘要2数量).Dan, .Fld(gColNo_伝摘要2数量).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_出荷単価).Dan, .Fld(gColNo_出荷単価).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_在庫単価).Dan, .Fld(gColNo_在庫単価).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_時価単価).Dan, .Fld(gColNo_時価単価).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_数量計算原価単価).Dan, .Fld(gColNo_数量計算原価単価).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_重量計算原価単価).Dan, .Fld(gColNo_重量計算原価単価).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_伝摘要4数量).Dan, .Fld(gColNo_伝摘要4数量).Retu, 0)
+
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(gColNo_品名).Dan, .Fld(gColNo_品名).Retu, Trim(PI_HinStruct.HIN_NM))
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(gColNo_規格).Dan, .Fld(gColNo_規格).Retu, Trim(PI_HinStruct.HIN_NM2))
+
+                ' The warehouse is cleared only when warehouse use is enabled. The 510-series
+                ' branch may refill it from the staff record.
+                If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(gColNo_倉庫).Dan, .Fld(gColNo_倉庫).Retu, "")
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(gColNo_倉庫名).Dan, .Fld(gColNo_倉庫名).Retu, "")
+                End If
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(gColNo_入数).Dan, .Fld(gColNo_入数).Retu, "")   '入数
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(gColNo_端数).Dan, .Fld(gColNo_端数).Retu, "")   '端数
+
+                '数量のため行レートを掛ける（数量）
+                WW_SuVal = Math.Abs(WW_SuVal) * m_DenkuUri(WW_DenkuIdx).SUR_FUGO
+
+                ' The stored quantity is the absolute entered value times the slip type's quantity
+                ' sign, so the typed sign is ignored. For example, an entry of -3 with SUR_FUGO 1
+                ' is stored as 3, and with SUR_FUGO -1 as -3.
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_数量).Dan, .Fld(gColNo_数量).Retu, WW_SuVal)   '数量
+
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(gColNo_単位).Dan, .Fld(gColNo_単位).Retu, Trim(PI_HinStruct.SUR_TANI_NM))
+
+
+                '単位重量セット
+                AutoCalc_TaniJur(PI_HinStruct.SUNPOU_1, PI_HinStruct.SUNPOU_2, PI_HinStruct.SUNPOU_3, PI_HinStruct.SUNPOU_4, PI_HinStruct.HIJYU, PI_HinStruct.METUKE, 0, PI_HinStruct.JUR_KEI_FL, PI_HinStruct.LOT_FL, PI_HinStruct.TANI_JUR)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_単位重量).Dan, .Fld(gColNo_単位重量).Retu, PI_HinStruct.TANI_JUR)   '単位重量
+                ' The weight is computed from the quantity after the slip sign has been applied.
+                AutoCalc_Jur(PI_HinStruct.JUR_KEI_FL, WW_JuVal, PI_HinStruct.SUNPOU_4, WW_SuVal, PI_HinStruct.JUR_HSU_FL, WW_Jur)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_重量).Dan, .Fld(gColNo_重量).Retu, WW_Jur)   '重量
+                '重量端数処理
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_標準分量).Dan, .Fld(gColNo_標準分量).Retu, 0)
+                '重量調整量
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_実分量).Dan, .Fld(gColNo_実分量).Retu, 0)                   '実分量
+                '単価区分
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(gColNo_合計情報).Dan, .Fld(gColNo_合計情報).Retu, Trim(PI_HinStruct.G_TANKA_KBN))
+                '入力単価
+                WW_LotVal = 0
+                ' The input price starts at 0. Only slip types 510, 520, 511 and 521 overwrite it
+                ' below.
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_仕入切上単価).Dan, .Fld(gColNo_仕入切上単価).Retu, WW_LotVal)
+                '単価区分(受払)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_卸区分単価).Dan, .Fld(gColNo_卸区分単価).Retu, 0)
+                '単価区分
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(gColNo_単価区分).Dan, .Fld(gColNo_単価区分).Retu, Trim(PI_HinStruct.TANKA_KBN))
+                '単価数量
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_単価数量).Dan, .Fld(gColNo_単価数量).Retu, 0)
+                '金額
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_単価切下額).Dan, .Fld(gColNo_単価切下額).Retu, 0)
+                '仕入先CD
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(gColNo_仕入先CD).Dan, .Fld(gColNo_仕入先CD).Retu, Trim(PI_HinStruct.SIRSK_CD))
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(gColNo_仕入先RM).Dan, .Fld(gColNo_仕入先RM).Retu, Trim(PI_HinStruct.SIRSK_RM))
+
+                SpdComm.SetCellValue_Boolean(spd1_Main, PI_FirstRow + .Fld(gColNo_適用).Dan, .Fld(gColNo_適用).Retu, False)
+
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(gColNo_品種コード).Dan, .Fld(gColNo_品種コード).Retu, Trim(PI_HinStruct.HIN_SYU_CD_URI))
+                WW_HinsyuIdx = FK07.FK07_GetHinsyuIdx(m_Hinsyu, Trim(PI_HinStruct.HIN_SYU_CD_URI))
+
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(gColNo_品種略称).Dan, .Fld(gColNo_品種略称).Retu, m_Hinsyu(WW_HinsyuIdx).HIN_SYU_RM)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(gColNo_品種分類).Dan, .Fld(gColNo_品種分類).Retu, m_Hinsyu(WW_HinsyuIdx).HIN_SYU_BNR)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_カットサイズ縦).Dan, .Fld(gColNo_カットサイズ縦).Retu, PI_HinStruct.HIJYU)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_カットサイズ横).Dan, .Fld(gColNo_カットサイズ横).Retu, PI_HinStruct.METUKE)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(gColNo_課税区分).Dan, .Fld(gColNo_課税区分).Retu, WW_Kazei)
+                WW_KazeiIdx = FK07.FK07_GetKazeiIdx(m_KazeiUri, PI_HinStruct.KAZEI_URICD.Trim)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(gColNo_課税区分略称).Dan, .Fld(gColNo_課税区分略称).Retu, m_KazeiUri(WW_KazeiIdx).KAZEI_RM)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(gColNo_課税率).Dan, .Fld(gColNo_課税率).Retu, WW_KazeiRitu)
+
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_金額).Dan, .Fld(gColNo_金額).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_消費税額).Dan, .Fld(gColNo_消費税額).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_課税対象額).Dan, .Fld(gColNo_課税対象額).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_非課税額).Dan, .Fld(gColNo_非課税額).Retu, 0)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(gColNo_事業区分).Dan, .Fld(gColNo_事業区分).Retu, Trim(PI_HinStruct.JIGYOU_CD))
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(gColNo_重量計算方法).Dan, .Fld(gColNo_重量計算方法).Retu, PI_HinStruct.JUR_HSU_FL)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(gColNo_Lot区分).Dan, .Fld(gColNo_Lot区分).Retu, PI_HinStruct.LOT_FL)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(gColNo_在庫要否区分).Dan, .Fld(gColNo_在庫要否区分).Retu, PI_HinStruct.ZAIKO_YOUHI)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(gColNo_原価計算方法).Dan, .Fld(gColNo_原価計算方法).Retu, PI_HinStruct.GENKA_HOU)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(gColNo_在庫管理区分).Dan, .Fld(gColNo_在庫管理区分).Retu, PI_HinStruct.SUR_KANRI_KBN)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(gColNo_換算方法).Dan, .Fld(gColNo_換算方法).Retu, PI_HinStruct.KNG_HSU_FL)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(gColNo_予定数量要否).Dan, .Fld(gColNo_予定数量要否).Retu, PI_HinStruct.YOTEI_SUR_YOUHI)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_予定数量).Dan, .Fld(gColNo_予定数量).Retu, PI_HinStruct.YOTEI_SUR)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(gColNo_工種).Dan, .Fld(gColNo_工種).Retu, PI_HinStruct.KOUSYU_CD)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(gColNo_計上区分).Dan, .Fld(gColNo_計上区分).Retu, PI_HinStruct.KEIJOU_CD)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(gColNo_重量調整区分).Dan, .Fld(gColNo_重量調整区分).Retu, PI_HinStruct.JUR_KEI_FL)
+
+                '元単価数量計算用の単価
+                If m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.DenUti Then
+                    ' For slips with tax-inclusive processing (DenUti), the master's tax-excluded
+                    ' cost prices go through AutoCalc_TankaUti with the line's tax rate and the
+                    ' customer's rounding flag. Otherwise they are stored unchanged.
+                    AutoCalc_TankaUti(PI_HinStruct.SUR_HGEN_TNK_NUKI, CDec(WW_KazeiRitu), m_Toksk.KNG_HSU_FL, WW_GenTank_S)
+                    AutoCalc_TankaUti(PI_HinStruct.JUR_HGEN_TNK_NUKI, CDec(WW_KazeiRitu), m_Toksk.KNG_HSU_FL, WW_GenTank_J)
+                Else
+                    WW_GenTank_S = PI_HinStruct.SUR_HGEN_TNK_NUKI
+                    WW_GenTank_J = PI_HinStruct.JUR_HGEN_TNK_NUKI
+                End If
+
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_数量計算基本単価).Dan, .Fld(gColNo_数量計算基本単価).Retu, WW_GenTank_S)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_重量計算基本単価).Dan, .Fld(gColNo_重量計算基本単価).Retu, WW_GenTank_J)
+
+                '画面上には、税抜きの単価を表示する
+                If m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.DenUti Then
+                    AutoCalc_TankaUti(PI_HinStruct.SUR_ZAIKO_TNK, CDec(WW_KazeiRitu), m_Toksk.KNG_HSU_FL, WW_ZTank)
+                    ' Here WW_STank receives the weight-based stock price, and WW_ZTank the
+                    ' quantity-based one.
+                    AutoCalc_TankaUti(PI_HinStruct.JUR_ZAIKO_TNK, CDec(WW_KazeiRitu), m_Toksk.KNG_HSU_FL, WW_STank)
+                Else
+                    WW_ZTank = PI_HinStruct.SUR_ZAIKO_TNK
+                    WW_STank = PI_HinStruct.JUR_ZAIKO_TNK
+                End If
+
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_数量在庫単価).Dan, .Fld(gColNo_数量在庫単価).Retu, WW_ZTank)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_重量在庫単価).Dan, .Fld(gColNo_重量在庫単価).Retu, WW_STank)
+
+                ' Only these four codes fill the warehouse, the input price and the 単価数量 price.
+                ' The 512-series codes, and any other code, leave them as zeroed above.
+                Select Case WW_Denku
+
+                    Case "510", "520", "511", "521"
+                        '出荷元改正対策　新倉庫対応
+                        If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
+                            If PI_HinStruct.ZAIKO_YOUHI = FKDef.genmZaikoYouhiKbn.Youhi Then
+                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(gColNo_倉庫).Dan, .Fld(gColNo_倉庫).Retu, m_Tanto.SOUKO_CD)
+                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(gColNo_倉庫名).Dan, .Fld(gColNo_倉庫名).Retu, m_Tanto.SOUKO_RM)
+                            End If
+                        End If
+
+                        '原価計算方法が「平均」
+                        If PI_HinStruct.GENKA_HOU = FKDef.genmGenkaHou.Heikin Then
+                            '単価区分が「受払区分」
+                            If PI_HinStruct.G_TANKA_KBN = "K" Then
+                                ' Average cost takes the base (cost) prices, and any other cost
+                                ' method takes the stock prices. Price kind "K" picks the
+                                ' weight-based price, and any other kind picks the quantity-based
+                                ' one.
+                                WW_UTank = WW_GenTank_J
+                            Else
+                                WW_UTank = WW_GenTank_S
+                            End If
+                        Else '先入先出法の場合
+                            '単価区分が「受払区分」
+                            If PI_HinStruct.G_TANKA_KBN = "K" Then
+                                WW_UTank = WW_STank
+                            Else
+                                WW_UTank = WW_ZTank
+                            End If
+                        End If
+
+                        '数量のため行レートを掛ける（時価単価、出荷単価、在庫単価）
+                        WW_UTank = Math.Abs(WW_UTank) * m_DenkuUri(WW_DenkuIdx).TANKA_FUGO
+
+                        ' The price sign is applied first. CutOnly then overrides the result with
+                        ' 0 whatever the master price.
+                        If WW_CutKbn = FKDef.genmCutTnkKbn.CutOnly Then
+                            WW_UTank = 0
+                        End If
+
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_仕入切上単価).Dan, .Fld(gColNo_仕入切上単価).Retu, WW_UTank)
+
+                        '入力単価（出荷単価）の時価単価がマスタに無かった場合の処理
+                        Call FK08.GetUriTnk(m_FK08UriTnkArg, txtNounyuCd.Text, PI_HinStruct.HIN_CD, PI_HinStruct.SUNPOU_1, PI_HinStruct.SUNPOU_2, PI_HinStruct.SUNPOU_4, PI_HinStruct.TANKA_KBN, PI_HinStruct.KOUSYU_CD, PI_HinStruct.KEIJOU_CD, txtDenYmd.Text.Trim, WW_SuVal, WW_Jur, WW_CutKbn, WW_KTank, FK08.FK08GetUriTnk_SorceTable.None, PI_HinStruct.KAKERITU_YOUHI)
+
+                        ' The price from the sale price lookup gets the same tax-inclusive
+                        ' conversion as the cost prices, before its sign is set.
+                        If m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.DenUti Then
+                            AutoCalc_TankaUti(WW_KTank, CDec(WW_KazeiRitu), m_Toksk.KNG_HSU_FL, WW_KTank)
+                        End If
+                        ' The sign comes from the slip type, not from the looked-up price. For
+                        ' example, 1200 with TANKA_FUGO -1 gives -1200.
+                        WW_KTank = Math.Abs(WW_KTank) * m_DenkuUri(WW_DenkuIdx).TANKA_FUGO
+
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_単価数量).Dan, .Fld(gColNo_単価数量).Retu, WW_KTank)
+
+                    Case "512", "522", "513", "523"
+
+                End Select
+
+            End With
+
+            ' This runs after all master values are in the line, so it works with the refreshed
+            ' product data.
+            Call SpdInput_On_Insu(PI_FirstRow, False)
+
+            'ReadOnly 設定
+            Call SpdSetCellState_OneLine(PI_FirstRow)
+
+            '行追加
+            If m_GamenKyoka.RowAdd AndAlso PI_FirstRow = spd1_Main.RowCount - m_SpdInfo.DanSuu Then
+                If m_GamenKyoka.RowDel Then
+                    With m_SpdInfo.Fld(0)
+                        ' The first field of the filled line is unlocked before the blank line is
+                        ' appended, and only when row deletion is allowed.
+                        spd1_Main.Cells(PI_FirstRow + .Dan, .Retu).Locked = False
+                        SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, True)
+                    End With
+                End If
+                ' The new line is appended at the current row count, so it always goes after the
+                ' line just filled. Renumbering follows so line numbers stay in sequence.
+                Call SpdAddNewRow(spd1_Main.RowCount)
+                Call SpdReNumber()
+            End If
+
+            ' Callers filling several lines can pass False and refresh the totals once at the end.
+            If PI_RefreshTotal = True Then Call RefreshTotal(PI_FirstRow)
+
+		Catch ex As Exception
+			' Frame 0 is this method, so the message names this class and method, not the failing
+			' callee.
+			WW_Ret = ex.Message & vbCrLf & vbCrLf & (New StackTrace).GetFrame(0).GetMethod.ReflectedType.ToString _
+			  & vbCrLf & (New StackTrace).GetFrame(0).GetMethod.Name
+
+		Finally
+			If WW_Ret <> "" Then
+				MessageBox.Show(WW_Ret, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+			End If
+		End Try
+	End Sub
+
+
+End Class

@@ -1,0 +1,5 @@
+Imports MiteRio.FC_Class
+
+Public Class Ctl_AnbUsr
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class FRM_LU42_002
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class CostSummaryForm
+    Inherits System.Windows.Forms.Form
+
+End Class

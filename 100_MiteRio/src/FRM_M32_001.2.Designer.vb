@@ -1,0 +1,52 @@
+Partial Class FRM_M32_001
+    Inherits MiteRio.FRM_COM01_001
+
+    Friend WithEvents btnUrl As Button
+    Friend WithEvents btnMail As Button
+    Friend WithEvents bgWorkerKousin As ComponentModel.BackgroundWorker
+    Friend WithEvents txtItiranKm As Ctl_GcColorText
+    Friend WithEvents Label26 As Label
+    Friend WithEvents txtBikou As Ctl_GcColorText
+    Friend WithEvents pnlSetumei As Panel
+    Friend WithEvents txtTokskBnrCd As Ctl_GcCdBox
+    Friend WithEvents lblTokskBnrNm As Label
+    Friend WithEvents cboTokskSyubetu As Ctl_GcColorCombo
+    Friend WithEvents txtTokskKbn5 As Ctl_GcColorText
+    Friend WithEvents txtTokskKbn4 As Ctl_GcColorText
+    Friend WithEvents txtTokskKbn3 As Ctl_GcColorText
+    Friend WithEvents txtTokskKbn2 As Ctl_GcColorText
+    Friend WithEvents txtTokskKbn1 As Ctl_GcColorText
+    Friend WithEvents txtSeqskCd As Ctl_GcCdBox
+    Friend WithEvents lblSeqskRm As Label
+    Friend WithEvents lblSeiqSim As Label
+    Friend WithEvents Panel2 As Panel
+    Friend WithEvents Label6 As Label
+    Friend WithEvents Label5 As Label
+    Friend WithEvents Label4 As Label
+    Friend WithEvents Label43 As Label
+    Friend WithEvents Label9 As Label
+    Friend WithEvents Label7 As Label
+    Friend WithEvents Label14 As Label
+    Friend WithEvents Label27 As Label
+    Friend WithEvents Label23 As Label
+    Friend WithEvents Label22 As Label
+    Friend WithEvents Label10 As Label
+    Friend WithEvents lblTokskKbn5 As Label
+    Friend WithEvents lblTokskKbn4 As Label
+    Friend WithEvents lblTokskKbn3 As Label
+    Friend WithEvents lblTokskKbn2 As Label
+    Friend WithEvents lblTokskKbn1 As Label
+    Friend WithEvents Label36 As Label
+    Friend WithEvents Label8 As Label
+    Friend WithEvents Label28 As Label
+    Friend WithEvents Label12 As Label
+    Friend WithEvents Label11 As Label
+    Friend WithEvents Label13 As Label
+    Friend WithEvents Label42 As Label
+    Friend WithEvents txtItiranNum As Ctl_GcColorNum
+    Friend WithEvents txtItiranDate As Ctl_GcColorDate
+    Friend WithEvents cboItiranCombo As Ctl_GcColorCombo
+    Friend WithEvents cboTaxProcFl As Ctl_GcColorCombo
+    Friend WithEvents cboGenkakeFl As Ctl_GcColorCombo
+    Friend WithEvents cboTaxHsuFl As Ctl_GcColorCombo
+End Class

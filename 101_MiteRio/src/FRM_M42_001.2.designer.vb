@@ -1,0 +1,55 @@
+Partial Class FRM_M42_001
+    Inherits MiteRio.FRM_COM01_001
+
+    Friend WithEvents btnHyoji As Button
+    Friend WithEvents lblCurrentName As Label
+    Friend WithEvents btnUrl As Button
+    Friend WithEvents btnMail As Button
+    Friend WithEvents bgWorkerKousin As System.ComponentModel.BackgroundWorker
+    Friend WithEvents txtItiranKm As Ctl_GcColorText
+    Friend WithEvents Label26 As Label
+    Friend WithEvents txtBikou As Ctl_GcColorText
+    Friend WithEvents pnlSetumei As Panel
+    Friend WithEvents txtSirskBnrCd As Ctl_GcCdBox
+    Friend WithEvents lblSirskBnrNm As Label
+    Friend WithEvents cboSirskSyubetu As Ctl_GcColorCombo
+    Friend WithEvents txtSirskKbn5 As Ctl_GcColorText
+    Friend WithEvents txtSirskKbn4 As Ctl_GcColorText
+    Friend WithEvents txtSirskKbn3 As Ctl_GcColorText
+    Friend WithEvents txtSirskKbn2 As Ctl_GcColorText
+    Friend WithEvents txtSirskKbn1 As Ctl_GcColorText
+    Friend WithEvents txtSihskCd As Ctl_GcCdBox
+    Friend WithEvents lblSihskRm As Label
+    Friend WithEvents lblShaSim As Label
+    Friend WithEvents Panel2 As Panel
+    Friend WithEvents Label6 As Label
+    Friend WithEvents Label5 As Label
+    Friend WithEvents Label4 As Label
+    Friend WithEvents Label43 As Label
+    Friend WithEvents Label9 As Label
+    Friend WithEvents Label7 As Label
+    Friend WithEvents Label14 As Label
+    Friend WithEvents Label27 As Label
+    Friend WithEvents Label23 As Label
+    Friend WithEvents Label22 As Label
+    Friend WithEvents Label10 As Label
+    Friend WithEvents lblSirskKbn5 As Label
+    Friend WithEvents lblSirskKbn4 As Label
+    Friend WithEvents lblSirskKbn3 As Label
+    Friend WithEvents lblSirskKbn2 As Label
+    Friend WithEvents lblSirskKbn1 As Label
+    Friend WithEvents Label36 As Label
+    Friend WithEvents Label8 As Label
+    Friend WithEvents Label28 As Label
+    Friend WithEvents Label12 As Label
+    Friend WithEvents Label11 As Label
+    Friend WithEvents Label13 As Label
+    Friend WithEvents Label42 As Label
+    Friend WithEvents txtItiranNum As Ctl_GcColorNum
+    Friend WithEvents txtItiranDate As Ctl_GcColorDate
+    Friend WithEvents cboItiranCombo As Ctl_GcColorCombo
+    Friend WithEvents lblCnter As Label
+    Friend WithEvents SpinButton1 As GrapeCity.Win.Editors.SpinButton
+    Friend WithEvents txtTegataSite As Ctl_GcColorNum
+    Friend WithEvents lblYayoiHjo As Label
+End Class

@@ -1,0 +1,55 @@
+Partial Class FRM_M52_001
+    Inherits MiteRio.FRM_COM01_001
+
+    Friend WithEvents lblKousyuNm As System.Windows.Forms.Label
+    Friend WithEvents txtJurZaiTnk As Ctl_GcColorNum
+    Friend WithEvents DropDownButton22 As GrapeCity.Win.Editors.DropDownButton
+    Friend WithEvents Label56 As System.Windows.Forms.Label
+    Friend WithEvents txtSurZaiTnk As Ctl_GcColorNum
+    Friend WithEvents DropDownButton23 As GrapeCity.Win.Editors.DropDownButton
+    Friend WithEvents cboHinSyuCdPrd As Ctl_GcColorCombo
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents txtBikou As Ctl_GcColorText
+    Friend WithEvents Label65 As System.Windows.Forms.Label
+    Friend WithEvents txtBikou2 As Ctl_GcColorText
+    Friend WithEvents Label66 As System.Windows.Forms.Label
+    Friend WithEvents txtBikou3 As Ctl_GcColorText
+    Friend WithEvents Label68 As System.Windows.Forms.Label
+    Friend WithEvents chkKanseihinFl As Ctl_ColorCheck
+    Friend WithEvents Label74 As System.Windows.Forms.Label
+    Friend WithEvents btnJokenSyosai As System.Windows.Forms.Button
+    Friend WithEvents grpJokenSyosai As System.Windows.Forms.GroupBox
+    Friend WithEvents Panel6 As System.Windows.Forms.Panel
+    Friend WithEvents chkFindSiyoOff As Ctl_ColorCheck
+    Friend WithEvents chkFindSiyoOn As Ctl_ColorCheck
+    Friend WithEvents Panel4 As System.Windows.Forms.Panel
+    Friend WithEvents chkFindZaikoHi As Ctl_ColorCheck
+    Friend WithEvents chkFindZaikoYou As Ctl_ColorCheck
+    Friend WithEvents Label76 As System.Windows.Forms.Label
+    Friend WithEvents Label77 As System.Windows.Forms.Label
+    Friend WithEvents txtFindKeijouCd As Ctl_GcCdBox
+    Friend WithEvents txtFindKousyuCd As Ctl_GcCdBox
+    Friend WithEvents lblItiranHinBnr4 As System.Windows.Forms.Label
+    Friend WithEvents lblItiranHinBnr3 As System.Windows.Forms.Label
+    Friend WithEvents lblItiranHinBnr2 As System.Windows.Forms.Label
+    Friend WithEvents lblItiranHinBnr1 As System.Windows.Forms.Label
+    Friend WithEvents pnlItiranJoken As System.Windows.Forms.Panel
+    Friend WithEvents Panel7 As System.Windows.Forms.Panel
+    Friend WithEvents txtFindSunpou1 As Ctl_GcColorNum
+    Friend WithEvents Panel5 As System.Windows.Forms.Panel
+    Friend WithEvents chkFindLotFl_Lot As Ctl_ColorCheck
+    Friend WithEvents chkFindLotFl_Normal As Ctl_ColorCheck
+    Friend WithEvents txtHyoumenCd As Ctl_GcCdBox
+    Friend WithEvents lblHyoumen As System.Windows.Forms.Label
+    Friend WithEvents Label82 As System.Windows.Forms.Label
+    Friend WithEvents txtSunpou_4_Tani As Ctl_GcColorText
+    Friend WithEvents Label80 As System.Windows.Forms.Label
+    Friend WithEvents txtSunpou_3_Tani As Ctl_GcColorText
+    Friend WithEvents lblSunpou3_Tani_Title As System.Windows.Forms.Label
+    Friend WithEvents txtSunpou_2_Tani As Ctl_GcColorText
+    Friend WithEvents Label78 As System.Windows.Forms.Label
+    Friend WithEvents txtSunpou_1_Tani As Ctl_GcColorText
+    Friend WithEvents Label75 As System.Windows.Forms.Label
+    Friend WithEvents lblMetuke As System.Windows.Forms.Label
+    Friend WithEvents Label83 As System.Windows.Forms.Label
+End Class
