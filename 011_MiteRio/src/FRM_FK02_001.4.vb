@@ -239,7 +239,7 @@ Partial Public Class FRM_FK02_001
 
             ' Suc and Inv both count as a finished read. Any other result is only shown as a
             ' message, and the caller gets no other sign of the failure.
-            If stce <> Com01Def.Com01Err.Suc And stce <> Com01Def.Com01Err.Inv Then
+            If stce <> Com01Def.Com01Err.Ok And stce <> Com01Def.Com01Err.Inv Then
                 strErrMsg = "得意先マスタの読み込みに失敗しました。"
                 Exit Sub
             End If
@@ -321,7 +321,7 @@ Partial Public Class FRM_FK02_001
 
             stce = FK01.gcnnMain.ExecuteAdapter(strMsg, m_ds, "")
 
-            If stce <> Com01Def.Com01Err.Suc And stce <> Com01Def.Com01Err.Inv Then
+            If stce <> Com01Def.Com01Err.Ok And stce <> Com01Def.Com01Err.Inv Then
                 strErrMsg = "得意先マスタの読み込みに失敗しました。（請求先取得）"
                 Exit Sub
             End If
@@ -402,7 +402,7 @@ Partial Public Class FRM_FK02_001
 
 
             stce = FK01.gcnnMain.ExecuteAdapter(strMsg, m_ds, "")
-            If stce <> Com01Def.Com01Err.Suc And stce <> Com01Def.Com01Err.Inv Then
+            If stce <> Com01Def.Com01Err.Ok And stce <> Com01Def.Com01Err.Inv Then
                 strErrMsg = "仕入先マスタの読み込みに失敗しました。"
                 Exit Sub
             End If
@@ -480,7 +480,7 @@ Partial Public Class FRM_FK02_001
             End Select
 
             stce = FK01.gcnnMain.ExecuteAdapter(strMsg, m_ds, "")
-            If stce <> Com01Def.Com01Err.Suc And stce <> Com01Def.Com01Err.Inv Then
+            If stce <> Com01Def.Com01Err.Ok And stce <> Com01Def.Com01Err.Inv Then
                 strErrMsg = "仕入先マスタの読み込みに失敗しました。（支払先取得）"
                 Exit Sub
             End If

@@ -270,7 +270,7 @@ Public Class FRM_F72_003
             'クエリ発行
             ComErr = FK01.gcnnMain.ExecuteAdapter(strSQL.ToString, ds, "")
             '該当データなし以外で検索にエラーがあった場合
-            If ComErr <> Com01Def.Com01Err.Suc Then
+            If ComErr <> Com01Def.Com01Err.Ok Then
                 ' Com01Err.Inv is treated as no data: Err_NoData is returned and PO_ErrMsg stays
                 ' empty, so the constructor shows no message for it.
                 If ComErr = Com01Def.Com01Err.Inv Then

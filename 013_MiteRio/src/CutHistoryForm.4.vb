@@ -626,7 +626,7 @@ Partial Public Class CutHistoryForm
             reader = New DataSet
             COM_DEF = gcnnMain.ExecuteAdapter(SQL.ToString, reader, "")
 
-            If COM_DEF <> Com01Def.Com01Err.Nor Then
+            If COM_DEF <> Com01Def.Com01Err.Ok Then
                 ' The Inv result maps to 15, which callers treat as "no data". Every other failure
                 ' returns -255 with a message.
                 If COM_DEF = Com01Def.Com01Err.Inv Then

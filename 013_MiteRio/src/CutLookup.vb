@@ -161,7 +161,7 @@ Public Module CutLookup
             ' newest row by DEN_YMD, then DATA_NO. If the query succeeds with no rows, Rows(0)
             ' throws and the method returns -255 with the exception text.
             udtError = FK01.gcnnMain.ExecuteAdapter(strSQL, objDs, "")           'H26.07.23
-            If udtError <> Com01Def.Com01Err.Fine Then
+            If udtError <> Com01Def.Com01Err.Ok Then
                 ' Inv becomes 15 with an empty message. Any other non-Fine result returns -255
                 ' with a read-failure message.
                 If udtError = Com01Def.Com01Err.Inv Then    'H26.07.23
@@ -241,7 +241,7 @@ Public Module CutLookup
             objDs = New DataSet
             ' DEN_NO 0 means no filter, which returns every cut and cut-log row of the company.
             udtError = FK01.gcnnMain.ExecuteAdapter(strSQL, objDs, "")      'H26.07.23
-            If udtError <> Com01Def.Com01Err.Fine Then
+            If udtError <> Com01Def.Com01Err.Ok Then
                 If udtError = Com01Def.Com01Err.Inv Then    'H26.07.23
                     intRtn = 15
                     Exit Try                                '存在エラー

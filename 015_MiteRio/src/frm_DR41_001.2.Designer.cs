@@ -604,7 +604,7 @@ namespace MiteRio
                 sb.AppendLine("  NSHL.MNT_YMD ");
                 ds = new System.Data.DataSet();
                 iComRet = FK01.gcnnMain.ExecuteAdapter(sb.ToString(), ref ds, "");
-                if (iComRet != Com01Def.Com01Err.OK)
+                if (iComRet != Com01Def.Com01Err.Ok)
                 {
                     if (iComRet == Com01Def.Com01Err.Inv)
                     {
@@ -700,7 +700,7 @@ namespace MiteRio
 
                 ds = new System.Data.DataSet();
                 iComRet = FK01.gcnnMain.ExecuteAdapter(sb.ToString(), ref ds, "");
-                if (iComRet != Com01Def.Com01Err.OK)
+                if (iComRet != Com01Def.Com01Err.Ok)
                 {
                     if (iComRet == Com01Def.Com01Err.Inv)
                     {

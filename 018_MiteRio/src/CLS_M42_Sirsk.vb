@@ -1,7 +1,7 @@
 Imports System.Text
 Imports System.Globalization
-Imports MasterDefs
-Imports AppDefinitions
+Imports MstDef
+Imports FKDef
 ''' <summary>
 '''　仕入先マスタ処理用クラス
 ''' </summary>
@@ -237,7 +237,7 @@ Public Class CLS_M42_Sirsk
                 Dim TusMstDef As New gtypSirskDef
                 ' GetUserDefData is an instance method, so a temporary instance on
                 ' AppConfig.gcnnMain is created to call it, whatever connection the caller uses.
-                Dim cls As New CLS_M42_Sirsk(AppConfig.gcnnMain)
+                Dim cls As New CLS_M42_Sirsk(FK01.gcnnMain)
                 cls.GetUserDefData(TusMstDef)
 
                 Me.KEISYO_NM = TusMstDef.KEISYO_NM
@@ -1198,7 +1198,7 @@ GetSirsk_err:
             End If
             ' This is always the last WHERE term. It limits results to the current company and
             ' absorbs the trailing AND of the conditions above.
-            strSQL = strSQL & " SK.KAISYA_CD = '" & AppConfig.gstrKaiCd & "' "
+            strSQL = strSQL & " SK.KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
             ' Junjo 0 sorts by supplier code ascending; any other value sorts descending.
             If .Junjo = 0 Then
@@ -1221,7 +1221,7 @@ GetSirsk_err:
     ''' <remarks></remarks>
     Public Function GetOneSirsk(ByVal PI_Cd As String, _
                                 ByRef PO_ErrMsg As String, _
-                                Optional ByRef PI_SiyoKbn As MasterDefs.defFindSiyoKbn = defFindSiyoKbn.All) As Integer
+                                Optional ByRef PI_SiyoKbn As MstDef.defFindSiyoKbn = defFindSiyoKbn.All) As Integer
 
         Dim RtnCode As Com01Def.Com01Err
         Dim Sql As String
@@ -1544,7 +1544,7 @@ InsertMyMstErr:
             Sql.AppendLine(" INPMAN, ")
             Sql.AppendLine(" CNTER ")
             Sql.AppendLine(") VALUES (")
-            Sql.AppendLine("'" & AppConfig.gstrKaiCd & "', ")
+            Sql.AppendLine("'" & FK01.gstrKaiCd & "', ")
             Sql.AppendLine("'" & SqlStr(PI_Struct.CD) & "', ")
             Sql.AppendLine("N'" & SqlStr(PI_Struct.KM) & "', ")
             Sql.AppendLine("N'" & SqlStr(PI_Struct.NM1) & "', ")
@@ -1616,12 +1616,12 @@ InsertMyMstErr:
             If PI_Struct.TRK_YMD <> "" Then
                 Sql.AppendLine("'" & SqlStr(PI_Struct.TRK_YMD) & "', ")
             Else
-                Sql.AppendLine(" '" & AppConfig.gcnnMain.GetSvrTime(False) & "', ")
+                Sql.AppendLine(" '" & FK01.gcnnMain.GetSvrTime(False) & "', ")
             End If
             If PI_Struct.MNT_YMD <> "" Then
                 Sql.AppendLine("'" & SqlStr(PI_Struct.MNT_YMD) & "', ")
             Else
-                Sql.AppendLine(" '" & AppConfig.gcnnMain.GetSvrTime(False) & "', ")
+                Sql.AppendLine(" '" & FK01.gcnnMain.GetSvrTime(False) & "', ")
             End If
             Sql.AppendLine("'" & SqlStr(PI_Struct.INPMAN) & "', ")
             Sql.AppendLine("0 ")
@@ -1903,7 +1903,7 @@ InsertRirekiErr:
             If PI_Struct.MNT_YMD <> "" Then
                 Sql.AppendLine(" MNT_YMD = '" & SqlStr(PI_Struct.MNT_YMD) & "', ")
             Else
-                Sql.AppendLine(" MNT_YMD = '" & AppConfig.gcnnMain.GetSvrTime(False) & "',")
+                Sql.AppendLine(" MNT_YMD = '" & FK01.gcnnMain.GetSvrTime(False) & "',")
             End If
 
             Sql.AppendLine(" INPMAN = '" & SqlStr(PI_Struct.INPMAN) & "', ")
@@ -1912,7 +1912,7 @@ InsertRirekiErr:
             Sql.AppendLine(" CNTER = (CNTER + 1) ")
             Sql.AppendLine("WHERE ")
             Sql.AppendLine(" SIRSK_CD = '" & SqlStr(PI_Struct.CD) & "' AND ")
-            Sql.AppendLine(" KAISYA_CD = '" & AppConfig.gstrKaiCd & "' ")
+            Sql.AppendLine(" KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
             RtnCode = DataAccess.RunSql(Sql.ToString(), UpdateCnt)
 
@@ -2028,7 +2028,7 @@ UPDATE_ERR:
             Sql = "DELETE FROM M42_SIRSK "
             Sql = Sql & "WHERE "
             Sql = Sql & " SIRSK_CD = '" & SqlStr(PI_Cd) & "' AND "
-            Sql = Sql & " KAISYA_CD = '" & AppConfig.gstrKaiCd & "' "
+            Sql = Sql & " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
             RtnCode = DataAccess.RunSql(Sql, IntRtnCode)
 
             Select Case RtnCode
@@ -2221,7 +2221,7 @@ SET_Exit:
             ' This excludes the payee's own row, which also carries its code in SIHSK_CD.
             Sql = Sql & " SIRSK_CD <> '" & SqlStr(PI_Struct.CD) & "' AND "
             Sql = Sql & " SIHSK_CD = '" & SqlStr(PI_Struct.CD) & "' AND "
-            Sql = Sql & " KAISYA_CD = '" & AppConfig.gstrKaiCd & "' "
+            Sql = Sql & " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
             RtnCode = DataAccess.RunSql(Sql, UpdCnt)
 
             Select Case RtnCode
@@ -2282,7 +2282,7 @@ COPY_END:
             Sql = "SELECT CNTER FROM M42_SIRSK WITH (UPDLOCK) "
             Sql = Sql & "WHERE "
             Sql = Sql & " SIRSK_CD = '" & SqlStr(PI_Cd) & "' AND "
-            Sql = Sql & " KAISYA_CD = '" & AppConfig.gstrKaiCd & "' "
+            Sql = Sql & " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
             myDs = New DataSet
             RtnCode = DataAccess.ExecuteAdapter(Sql, myDs, "")
@@ -2366,7 +2366,7 @@ LockMyRec_End:
             Sql = Sql & " SIHSK_CD = '" & SqlStr(PI_SihskCd) & "' AND "
             ' Only dependents are locked; the payee row itself is locked by FncLockMyRec.
             Sql = Sql & " SIRSK_CD <> '" & SqlStr(PI_SihskCd) & "' AND "
-            Sql = Sql & " KAISYA_CD = '" & AppConfig.gstrKaiCd & "' "
+            Sql = Sql & " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
             myDs = New DataSet
             RtnCode = DataAccess.ExecuteAdapter(Sql, myDs, "")
@@ -2515,7 +2515,7 @@ LockMyRec_End:
                 Sql = ""
                 ' Only whether any row exists matters, within the current company.
                 Sql = "SELECT " & KeyNm & " FROM " & TableNm & " WHERE " & KeyNm & " = '" & SqlStr(PI_DelCd) & "' "
-                Sql = Sql & " AND KAISYA_CD = '" & AppConfig.gstrKaiCd & "' "
+                Sql = Sql & " AND KAISYA_CD = '" & FK01.gstrKaiCd & "' "
                 myDs = New DataSet
                 RtnCode = DataAccess.ExecuteAdapter(Sql, myDs, "")
 
@@ -2544,7 +2544,7 @@ LockMyRec_End:
             ' The row itself is excluded because a payee's SIHSK_CD holds its own code. The first
             ' dependent found is named in the message.
             Sql = Sql & " WHERE SIHSK_CD = '" & SqlStr(PI_DelCd) & "' AND SIRSK_CD <>  '" & SqlStr(PI_DelCd) & "'"
-            Sql = Sql & " AND KAISYA_CD = '" & AppConfig.gstrKaiCd & "' "
+            Sql = Sql & " AND KAISYA_CD = '" & FK01.gstrKaiCd & "' "
             myDs = New DataSet
             RtnCode = DataAccess.ExecuteAdapter(Sql, myDs, "")
 
@@ -2605,7 +2605,7 @@ DeleteCheck_End:
             Sql = Sql & "WHERE "
             Sql = Sql & " SIRSK_CD <> '" & SqlStr(PI_SirskCd) & "' AND "
             Sql = Sql & " SIHSK_CD = '" & SqlStr(PI_SirskCd) & "' AND "
-            Sql = Sql & " KAISYA_CD = '" & AppConfig.gstrKaiCd & "' "
+            Sql = Sql & " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
             Sql = Sql & "ORDER BY SIRSK_CD "
 
             myDs = New DataSet
@@ -2670,7 +2670,7 @@ FncCheckOyaSiyo_End:
             Sql = ""
             Sql = Sql & "SELECT YAYOI_HJO FROM M42_SIRSK WHERE "
             Sql = Sql & " SIRSK_CD = '" & SqlStr(PI_SirskCd) & "' AND "
-            Sql = Sql & " KAISYA_CD = '" & AppConfig.gstrKaiCd & "' "
+            Sql = Sql & " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
             myDs = New DataSet
             RtnCode = DataAccess.ExecuteAdapter(Sql, myDs, "")
@@ -2712,7 +2712,7 @@ FncCheckOyaSiyo_End:
             ' An empty PI_Hjo is searched like any other value and matches other in-use payees
             ' whose code is also empty.
             Sql = Sql & " YAYOI_HJO = '" & SqlStr(PI_Hjo) & "' AND "
-            Sql = Sql & " KAISYA_CD = '" & AppConfig.gstrKaiCd & "' "
+            Sql = Sql & " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
             Sql = Sql & "ORDER BY SIRSK_CD "
 
             myDs = New DataSet
@@ -2778,7 +2778,7 @@ FncCheckYayoiHjo_End:
             Sql = ""
             Sql = Sql & "SELECT BUGYO_TORISK FROM M42_SIRSK WHERE "
             Sql = Sql & " SIRSK_CD = '" & SqlStr(PI_SirskCd) & "' AND "
-            Sql = Sql & " KAISYA_CD = '" & AppConfig.gstrKaiCd & "' "
+            Sql = Sql & " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
             myDs = New DataSet
             RtnCode = DataAccess.ExecuteAdapter(Sql, myDs, "")
@@ -2811,7 +2811,7 @@ FncCheckYayoiHjo_End:
             Sql = Sql & " OYA_FL = 1 AND "
             Sql = Sql & " SIYO_KBN = 1 AND "
             Sql = Sql & " BUGYO_TORISK = '" & SqlStr(PI_Torisk) & "' AND "
-            Sql = Sql & " KAISYA_CD = '" & AppConfig.gstrKaiCd & "' "
+            Sql = Sql & " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
             Sql = Sql & "ORDER BY SIRSK_CD "
 
             myDs = New DataSet
@@ -2878,7 +2878,7 @@ FncCheckBugyoTorisk_End:
             Sql = ""
             Sql = Sql & "SELECT DAIJIN_HJO FROM M42_SIRSK WHERE "
             Sql = Sql & " SIRSK_CD = '" & SqlStr(PI_SirskCd) & "' AND "
-            Sql = Sql & " KAISYA_CD = '" & AppConfig.gstrKaiCd & "' "
+            Sql = Sql & " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
             myDs = New DataSet
             RtnCode = DataAccess.ExecuteAdapter(Sql, myDs, "")
@@ -2911,7 +2911,7 @@ FncCheckBugyoTorisk_End:
             Sql = Sql & " OYA_FL = 1 AND "
             Sql = Sql & " SIYO_KBN = 1 AND "
             Sql = Sql & " DAIJIN_HJO = '" & SqlStr(PI_Hjo) & "' AND "
-            Sql = Sql & " KAISYA_CD = '" & AppConfig.gstrKaiCd & "' "
+            Sql = Sql & " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
             Sql = Sql & "ORDER BY SIRSK_CD "
 
             myDs = New DataSet
@@ -2956,48 +2956,48 @@ FncCheckDaijinHjo_End:
     ''' <returns>エラーがあった場合(listのcntが1以上）</returns>
     ''' <remarks></remarks>
     Public Function FncErrCheck(ByRef PI_Struct As gtypSirsk, _
-                                ByRef PO_ErrMsg As String) As List(Of MasterDefs.gtypMstErrCheck)
+                                ByRef PO_ErrMsg As String) As List(Of MstDef.gtypMstErrCheck)
         ' Returns the list of field errors, empty when the input passes. PI_Struct is changed in
         ' place: an empty SIHSK_CD makes the supplier its own payee, and closing-day fields not
         ' used by the chosen SIME_TYPE are cleared. Closing-term rules apply only to payees,
         ' because a dependent's terms are replaced from its payee by FncSetFromSihsk.
-        Dim ArrayErrCheck As New List(Of MasterDefs.gtypMstErrCheck)
-        Dim TypErrCheck As MasterDefs.gtypMstErrCheck
+        Dim ArrayErrCheck As New List(Of MstDef.gtypMstErrCheck)
+        Dim TypErrCheck As MstDef.gtypMstErrCheck
 
         Try
             PO_ErrMsg = ""
 
             '仕入先コード
             If PI_Struct.CD.Trim() = "" Then
-                TypErrCheck = New MasterDefs.gtypMstErrCheck
+                TypErrCheck = New MstDef.gtypMstErrCheck
                 TypErrCheck.SetValue("CD", "仕入先コードが指定されていません")
                 ArrayErrCheck.Add(TypErrCheck)
             End If
 
             '仕入先名1
             If PI_Struct.NM1.Trim() = "" Then
-                TypErrCheck = New MasterDefs.gtypMstErrCheck
+                TypErrCheck = New MstDef.gtypMstErrCheck
                 TypErrCheck.SetValue("NM1", "仕入先名１が指定されていません")
                 ArrayErrCheck.Add(TypErrCheck)
             End If
 
             '仕入先略名
             If PI_Struct.RM.Trim() = "" Then
-                TypErrCheck = New MasterDefs.gtypMstErrCheck
+                TypErrCheck = New MstDef.gtypMstErrCheck
                 TypErrCheck.SetValue("RM", "仕入先略名が指定されていません")
                 ArrayErrCheck.Add(TypErrCheck)
             End If
 
             '仕入先分類コード
             If PI_Struct.SIRSK_BNR_CD.Trim() = "" Then
-                TypErrCheck = New MasterDefs.gtypMstErrCheck
+                TypErrCheck = New MstDef.gtypMstErrCheck
                 TypErrCheck.SetValue("TOKSK_BNR_CD", "仕入先分類コードが指定されていません")
                 ArrayErrCheck.Add(TypErrCheck)
             End If
 
             '営業担当者コード
             If PI_Struct.EIG_TNT_CD.Trim() = "" Then
-                TypErrCheck = New MasterDefs.gtypMstErrCheck
+                TypErrCheck = New MstDef.gtypMstErrCheck
                 TypErrCheck.SetValue("EIG_TNT_CD", "営業担当者コードが指定されていません")
                 ArrayErrCheck.Add(TypErrCheck)
             End If
@@ -3013,13 +3013,13 @@ FncCheckDaijinHjo_End:
 
             ' This rule and the next apply to payees and dependents alike.
             If PI_Struct.TAX_PROC_FL = genmTaxProcFl.SeiqSoto And PI_Struct.GENKAKE_FL = genmGenKakeFl.Cash Then
-                TypErrCheck = New MasterDefs.gtypMstErrCheck
+                TypErrCheck = New MstDef.gtypMstErrCheck
                 TypErrCheck.SetValue("TAX_PROC_FL", "税処理区分が支払時外税の時、現掛区分に現金は登録できません")
                 ArrayErrCheck.Add(TypErrCheck)
             End If
 
             If PI_Struct.SIME_TYPE = genmSimeType.Tudo And PI_Struct.TAX_PROC_FL = genmTaxProcFl.SeiqSoto Then
-                TypErrCheck = New MasterDefs.gtypMstErrCheck
+                TypErrCheck = New MstDef.gtypMstErrCheck
                 TypErrCheck.SetValue("TAX_PROC_FL", "都度支払 かつ 税処理区分＝支払時外税 の組み合わせは登録できません")
                 ArrayErrCheck.Add(TypErrCheck)
 
@@ -3037,7 +3037,7 @@ FncCheckDaijinHjo_End:
                         ' Slots 2 and 3 use 0 for unused. (10, 20, 25) passes, (10, 20, 15) fails,
                         ' and (99, 15, 0) fails because 99 is compared as a number. With slot 2 at
                         ' 0, slot 3 is not compared with slot 1, so (10, 0, 25) passes.
-                        TypErrCheck = New MasterDefs.gtypMstErrCheck
+                        TypErrCheck = New MstDef.gtypMstErrCheck
                         TypErrCheck.SetValue("SIME_YMD1", "締日は　締日1＜締日2＜締日3　でなければいけません")
                         ArrayErrCheck.Add(TypErrCheck)
                     End If
@@ -3047,14 +3047,14 @@ FncCheckDaijinHjo_End:
                     And PI_Struct.SIME_YMD1 <> 99 Then
                         ' 99 is accepted in slot 1 alongside 1 to 27; Initialize sets 99 as the
                         ' default.
-                        TypErrCheck = New MasterDefs.gtypMstErrCheck
+                        TypErrCheck = New MstDef.gtypMstErrCheck
                         TypErrCheck.SetValue("SIME_YMD1", "月締の場合、締日１は 1～27または99 のみ設定可能です")
                         ArrayErrCheck.Add(TypErrCheck)
                     End If
                     '締日２は０以上２７以下または９９
                     If (PI_Struct.SIME_YMD2 < 0 Or PI_Struct.SIME_YMD2 > 27) _
                     And PI_Struct.SIME_YMD2 <> 99 Then
-                        TypErrCheck = New MasterDefs.gtypMstErrCheck
+                        TypErrCheck = New MstDef.gtypMstErrCheck
                         TypErrCheck.SetValue("SIME_YMD2", "月締の場合、締日２は 0～27または99 のみ設定可能です")
                         ArrayErrCheck.Add(TypErrCheck)
                     End If
@@ -3066,7 +3066,7 @@ FncCheckDaijinHjo_End:
                     '締日３は０以上２７以下または９９
                     If (PI_Struct.SIME_YMD3 < 0 Or PI_Struct.SIME_YMD3 > 27) _
                     And PI_Struct.SIME_YMD3 <> 99 Then
-                        TypErrCheck = New MasterDefs.gtypMstErrCheck
+                        TypErrCheck = New MstDef.gtypMstErrCheck
                         TypErrCheck.SetValue("SIME_YMD2", "月締の場合、締日３は 0～27または99 のみ設定可能です")
                         ArrayErrCheck.Add(TypErrCheck)
                     End If
@@ -3081,7 +3081,7 @@ FncCheckDaijinHjo_End:
                     ' Weekly closing allows only 91 to 97 in slot 1; slots 2 and 3 and their codes
                     ' are reset below.
                     If PI_Struct.SIME_YMD1 < 91 Or PI_Struct.SIME_YMD1 > 97 Then
-                        TypErrCheck = New MasterDefs.gtypMstErrCheck
+                        TypErrCheck = New MstDef.gtypMstErrCheck
                         TypErrCheck.SetValue("SIME_YMD1", "週締めの場合、締日１は 91～97 のみ設定可能です")
                         ArrayErrCheck.Add(TypErrCheck)
                     End If
@@ -3105,14 +3105,14 @@ FncCheckDaijinHjo_End:
                 '締日区分が月締・週締の場合は「回収方法コード１」が必須
                 If PI_Struct.SIME_TYPE = genmSimeType.Tuki Or PI_Struct.SIME_TYPE = genmSimeType.Syu Then
                     If PI_Struct.SIME_TYPE = genmSimeType.Tudo And PI_Struct.KAISYU_CD_TUDO.Trim() = "" Then
-                        TypErrCheck = New MasterDefs.gtypMstErrCheck
+                        TypErrCheck = New MstDef.gtypMstErrCheck
                         TypErrCheck.SetValue("KAISYU_CD_TUDO", "都度請求の回収方法コードが設定されていません")
                         ArrayErrCheck.Add(TypErrCheck)
                     End If
                     If PI_Struct.SIME_TYPE = genmSimeType.Tuki Or PI_Struct.SIME_TYPE = genmSimeType.Syu Then
                         ' Monthly and weekly payees need collection code 1.
                         If PI_Struct.KAISYU_CD1.Trim() = "" Then
-                            TypErrCheck = New MasterDefs.gtypMstErrCheck
+                            TypErrCheck = New MstDef.gtypMstErrCheck
                             TypErrCheck.SetValue("KAISYU_CD1", "締日１を設定する場合は決済方法コード１も設定が必要です")
                             ArrayErrCheck.Add(TypErrCheck)
                         End If
@@ -3121,19 +3121,19 @@ FncCheckDaijinHjo_End:
                     '締日２が設定されていて回収方法２が未設定なら不正
                     If PI_Struct.SIME_YMD2 <> 0 And PI_Struct.KAISYU_CD2.Trim() = "" Then
                         ' A used slot needs its collection code.
-                        TypErrCheck = New MasterDefs.gtypMstErrCheck
+                        TypErrCheck = New MstDef.gtypMstErrCheck
                         TypErrCheck.SetValue("KAISYU_CD2", "締日２を設定する場合は決済方法コード２も設定が必要です")
                         ArrayErrCheck.Add(TypErrCheck)
                     End If
                     '締日３が設定されていて回収方法３が未設定なら不正
                     If PI_Struct.SIME_YMD3 <> 0 And PI_Struct.KAISYU_CD3.Trim() = "" Then
-                        TypErrCheck = New MasterDefs.gtypMstErrCheck
+                        TypErrCheck = New MstDef.gtypMstErrCheck
                         TypErrCheck.SetValue("KAISYU_CD3", "締日３を設定する場合は決済方法コード３も設定が必要です")
                         ArrayErrCheck.Add(TypErrCheck)
                     End If
                 ElseIf PI_Struct.KAISYU_CD_TUDO = "" Then
                     ' Any other closing type needs KAISYU_CD_TUDO.
-                    TypErrCheck = New MasterDefs.gtypMstErrCheck
+                    TypErrCheck = New MstDef.gtypMstErrCheck
                     TypErrCheck.SetValue("KAISYU_CD_TUDO", "都度支払用の回収方法コードを設定してください")
                     ArrayErrCheck.Add(TypErrCheck)
                 End If
@@ -3243,7 +3243,7 @@ FncCheckDaijinHjo_End:
                 ' and the DELETE is skipped.
                 Sql = "SELECT " & KeyNm & " FROM " & TableNm & " WITH (UPDLOCK) WHERE "
                 Sql = Sql & " " & KeyNm & " = '" & SqlStr(PI_DelCd) & "' AND "
-                Sql = Sql & " KAISYA_CD = '" & AppConfig.gstrKaiCd & "' "
+                Sql = Sql & " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
                 ' This releases the previous table's DataSet before the next query.
                 If myDs IsNot Nothing Then
@@ -3257,7 +3257,7 @@ FncCheckDaijinHjo_End:
                     Sql_Ins = ""
                     Sql_Ins = "DELETE FROM " & TableNm & " WHERE "
                     Sql_Ins = Sql_Ins & " " & KeyNm & " = '" & SqlStr(PI_DelCd) & "' AND "
-                    Sql_Ins = Sql_Ins & " KAISYA_CD = '" & AppConfig.gstrKaiCd & "' "
+                    Sql_Ins = Sql_Ins & " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
                     RtnCode = DataAccess.RunSql(Sql_Ins, 0)
                     If RtnCode < 0 Then
@@ -3305,7 +3305,7 @@ DeleteOtherError:
     ''' <returns></returns>
     ''' <remarks></remarks>
     Private Function FncInsertRireki(ByVal PI_SirskCd As String, _
-                                     ByVal PI_LogKbn As MasterDefs.defLogFl, _
+                                     ByVal PI_LogKbn As MstDef.defLogFl, _
                                      ByVal PI_NewCnter As Integer, _
                                      ByRef PO_ErrMsg As String) As Integer
 
@@ -3402,7 +3402,7 @@ DeleteOtherError:
             Sql.AppendLine(" CNTER ")
             Sql.AppendLine(") ")
             Sql.AppendLine(" SELECT ")
-            Sql.AppendLine("'" & AppConfig.gstrKaiCd & "', ")
+            Sql.AppendLine("'" & FK01.gstrKaiCd & "', ")
             Sql.AppendLine(" " & PI_LogKbn & ", ")
             If PI_NewCnter = -1 Then
                 Sql.AppendLine(" CNTER, ")
@@ -3485,7 +3485,7 @@ DeleteOtherError:
             If PI_LogKbn = defLogFl.Del Then
                 ' For a delete, the history's MNT_YMD holds the server time of the deletion rather
                 ' than the last maintenance time.
-                Sql.AppendLine(" '" & AppConfig.gcnnMain.GetSvrTime(False) & "', ")
+                Sql.AppendLine(" '" & FK01.gcnnMain.GetSvrTime(False) & "', ")
             Else
                 Sql.AppendLine(" MNT_YMD, ")
             End If
@@ -3496,7 +3496,7 @@ DeleteOtherError:
             Sql.AppendLine("FROM M42_SIRSK ")
             Sql.AppendLine("WHERE ")
             Sql.AppendLine(" SIRSK_CD = '" & SqlStr(PI_SirskCd) & "' AND ")
-            Sql.AppendLine(" KAISYA_CD = '" & AppConfig.gstrKaiCd & "' ")
+            Sql.AppendLine(" KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
             RtnCode = DataAccess.RunSql(Sql.ToString(), UpdateCnt)
 
@@ -3719,7 +3719,7 @@ GetSihskZan_err:
             strSQL = strSQL & " SK.SIRSK_CD <= '" & SqlStr(PI_SihskCdTo) & "' AND "
         End If
 
-        strSQL = strSQL & " SK.KAISYA_CD = '" & AppConfig.gstrKaiCd & "' "
+        strSQL = strSQL & " SK.KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
         ' ZN.SIHSK_CD equals SK.SIRSK_CD through the join, so this is supplier code order.
         strSQL = strSQL & "ORDER BY ZN.SIHSK_CD ASC "
@@ -3754,12 +3754,12 @@ GetSihskZan_err:
             PO_Struct.SIME_YMD2 = .Item("SIME_YMD2")
             PO_Struct.SIME_YMD3 = .Item("SIME_YMD3")
 
-            PO_Struct.ST_KAZN_YMD = DateFormatter.Com06_99toDD(CStr(.Item("ST_KAZN_YMD")))
+            PO_Struct.ST_KAZN_YMD = Com06.Com06_99toDD(CStr(.Item("ST_KAZN_YMD")))
             PO_Struct.ST_KAZN_KIN = .Item("ST_KAZN_KIN")
 
             PO_Struct.ST_MIZN_KIN = .Item("ST_MIZN_KIN")
 
-            PO_Struct.ST_SHZN_YMD = DateFormatter.Com06_99toDD(CStr(.Item("ST_SHZN_YMD")))
+            PO_Struct.ST_SHZN_YMD = Com06.Com06_99toDD(CStr(.Item("ST_SHZN_YMD")))
             PO_Struct.ST_SHZN_KIN = .Item("ST_SHZN_KIN")
 
             PO_Struct.CNTER = .Item("CNTER")
@@ -3811,7 +3811,7 @@ GetSihskZan_err:
 
                 Sql = "DELETE FROM M64_SIHSK_ZAN WHERE "
                 Sql = Sql & " SIHSK_CD = '" & SqlStr(PI_SihskCd) & "' AND "
-                Sql = Sql & " KAISYA_CD = '" & AppConfig.gstrKaiCd & "'"
+                Sql = Sql & " KAISYA_CD = '" & FK01.gstrKaiCd & "'"
 
                 RtnCode = DataAccess.RunSql(Sql, UpdateCnt)
 
@@ -3852,15 +3852,15 @@ InsertZanData:
             Sql = Sql & " INPMAN "
             Sql = Sql & ") "
             Sql = Sql & " SELECT "
-            Sql = Sql & "'" & AppConfig.gstrKaiCd & "', "
+            Sql = Sql & "'" & FK01.gstrKaiCd & "', "
             Sql = Sql & "'" & SqlStr(PI_SihskCd) & "', "
             Sql = Sql & " TRK_YMD, "
             Sql = Sql & " MNT_YMD, "
             ' INPMAN is the logged-in user from AppConfig, not PI_Struct.INPMAN.
-            Sql = Sql & "'" & AppConfig.gstrInpMan & "'"
+            Sql = Sql & "'" & FK01.gstrInpMan & "'"
             Sql = Sql & "FROM M42_SIRSK "
             Sql = Sql & "WHERE "
-            Sql = Sql & " KAISYA_CD = '" & AppConfig.gstrKaiCd & "' AND "
+            Sql = Sql & " KAISYA_CD = '" & FK01.gstrKaiCd & "' AND "
             Sql = Sql & " SIHSK_CD = '" & SqlStr(PI_SihskCd) & "' "
 
 
@@ -3940,7 +3940,7 @@ InsertZanErr:
                 ' Only columns whose flag is set in _balanceUpdateFlags are written. That field
                 ' starts with every flag False, so unless the caller sets flags or calls AllOn,
                 ' only MNT_YMD, INPMAN and CNTER change.
-                Sql = Sql & " ST_KAZN_YMD = '" & SqlStr(DateFormatter.Com06_DDto99(PI_Struct.ST_KAZN_YMD)) & "', "
+                Sql = Sql & " ST_KAZN_YMD = '" & SqlStr(Com06.Com06_DDto99(PI_Struct.ST_KAZN_YMD)) & "', "
             End If
             If _balanceUpdateFlags.importST_KAZN_KIN = True Then
                 Sql = Sql & " ST_KAZN_KIN = " & PI_Struct.ST_KAZN_KIN & ", "
@@ -3949,7 +3949,7 @@ InsertZanErr:
                 Sql = Sql & " ST_MIZN_KIN = " & PI_Struct.ST_MIZN_KIN & ", "
             End If
             If _balanceUpdateFlags.importST_SHZN_YMD = True Then
-                Sql = Sql & " ST_SHZN_YMD = '" & SqlStr(DateFormatter.Com06_DDto99(PI_Struct.ST_SHZN_YMD)) & "', "
+                Sql = Sql & " ST_SHZN_YMD = '" & SqlStr(Com06.Com06_DDto99(PI_Struct.ST_SHZN_YMD)) & "', "
             End If
             If _balanceUpdateFlags.importST_SHZN_KIN = True Then
                 Sql = Sql & " ST_SHZN_KIN = " & PI_Struct.ST_SHZN_KIN & ", "
@@ -3957,19 +3957,19 @@ InsertZanErr:
 
             '更新日付の指定がなかったらサーバ時刻をセット
             If PI_MntYmd = "" Then
-                Sql = Sql & " MNT_YMD = '" & AppConfig.gcnnMain.GetSvrTime(False) & "',"
+                Sql = Sql & " MNT_YMD = '" & FK01.gcnnMain.GetSvrTime(False) & "',"
             Else
                 Sql = Sql & " MNT_YMD = '" & SqlStr(PI_MntYmd) & "',"
             End If
 
-            Sql = Sql & " INPMAN = '" & AppConfig.gstrInpMan & "', "
+            Sql = Sql & " INPMAN = '" & FK01.gstrInpMan & "', "
             ' CNTER advances from the stored value, so a record read before this update fails the
             ' next counter check.
             Sql = Sql & " CNTER = (CNTER + 1) "
 
             Sql = Sql & "WHERE "
             Sql = Sql & " SIHSK_CD = '" & SqlStr(PI_Struct.CD) & "' AND "
-            Sql = Sql & " KAISYA_CD = '" & AppConfig.gstrKaiCd & "' "
+            Sql = Sql & " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
             RtnCode = DataAccess.RunSql(Sql, UpdateCnt)
 
@@ -4059,7 +4059,7 @@ UpdateZanErr:
                 Sql = Sql & " ST_SHZN_KIN = 0 AND "
             End If
 
-            Sql = Sql & " KAISYA_CD = '" & AppConfig.gstrKaiCd & "'"
+            Sql = Sql & " KAISYA_CD = '" & FK01.gstrKaiCd & "'"
 
             RtnCode = DataAccess.RunSql(Sql, UpdateCnt)
 
@@ -4117,7 +4117,7 @@ DeleteError:
             Sql = "SELECT CNTER FROM M64_SIHSK_ZAN WITH (UPDLOCK) "
             Sql = Sql & "WHERE "
             Sql = Sql & " SIHSK_CD = '" & SqlStr(PI_SihskCd) & "' AND "
-            Sql = Sql & " KAISYA_CD = '" & AppConfig.gstrKaiCd & "' "
+            Sql = Sql & " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
             myDs = New DataSet
             RtnCode = DataAccess.ExecuteAdapter(Sql, myDs, "")
@@ -4196,7 +4196,7 @@ LockMyRec_End:
             Sql.AppendLine("FROM C15_UNYO ")
             ' The LIKE only narrows the rows. Each key is matched exactly below, and unknown keys
             ' are ignored.
-            Sql.AppendLine("WHERE UNYO_KEY LIKE '%M42Def%' AND KAISYA_CD ='" & AppConfig.gstrKaiCd & "' ")
+            Sql.AppendLine("WHERE UNYO_KEY LIKE '%M42Def%' AND KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
 
 
             myDs = New DataSet()
@@ -4257,7 +4257,7 @@ LockMyRec_End:
             Sql.AppendLine("WHERE ")
             ' LOWER on both sides finds codes that are equal when letter case is ignored.
             Sql.AppendLine(" LOWER(SIRSK_CD) = LOWER('" & SqlStr(PI_Cd.Trim()) & "') ")
-            Sql.AppendLine(" AND KAISYA_CD = '" & AppConfig.gstrKaiCd & "' ")
+            Sql.AppendLine(" AND KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
             myDs = New DataSet()
             RtnCode = DataAccess.ExecuteAdapter(Sql.ToString(), myDs, "")

@@ -83,7 +83,7 @@ Partial Public Class PurchaseHistoryForm
             rtn = gcnnMain.ExecuteAdapter(OP_sql.ToString, DR65_ds, "")
             ' An Inv result returns 15 with PO_ErrMsg left empty. Any other failure keeps -255 and
             ' sets a message.
-            If rtn <> Com01Def.Com01Err.Nom Then
+            If rtn <> Com01Def.Com01Err.Ok Then
                 If rtn = Com01Def.Com01Err.Inv Then
                     Read_DR65_KAKOU_HD_LOG = 15
                     Exit Function
@@ -176,7 +176,7 @@ Partial Public Class PurchaseHistoryForm
             DR66_ds = New DataSet
 
             rtn = gcnnMain.ExecuteAdapter(OP_sql.ToString, DR66_ds, "")
-            If rtn <> Com01Def.Com01Err.Nom Then
+            If rtn <> Com01Def.Com01Err.Ok Then
                 If rtn = Com01Def.Com01Err.Inv Then
                     Read_DR66_KAKOU_ZAI_LOG = 15
                     Exit Function
@@ -269,7 +269,7 @@ Partial Public Class PurchaseHistoryForm
             DR67_ds = New DataSet
 
             rtn = gcnnMain.ExecuteAdapter(OP_sql.ToString, DR67_ds, "")
-            If rtn <> Com01Def.Com01Err.Nom Then
+            If rtn <> Com01Def.Com01Err.Ok Then
                 If rtn = Com01Def.Com01Err.Inv Then
                     Read_DR67_KAKOU_BD_LOG = 15
                     Exit Function
@@ -363,7 +363,7 @@ Partial Public Class PurchaseHistoryForm
 
 
             rtn = gcnnMain.ExecuteAdapter(OP_sql.ToString, D65_ds, "")
-            If rtn <> Com01Def.Com01Err.Nom Then
+            If rtn <> Com01Def.Com01Err.Ok Then
                 If rtn = Com01Def.Com01Err.Inv Then
                     Read_D65_SIR_HD = 15
                     Exit Function
@@ -450,7 +450,7 @@ Partial Public Class PurchaseHistoryForm
             D67_ds = New DataSet
 
             rtn = gcnnMain.ExecuteAdapter(OP_sql.ToString, D67_ds, "")
-            If rtn <> Com01Def.Com01Err.Nom Then
+            If rtn <> Com01Def.Com01Err.Ok Then
                 If rtn = Com01Def.Com01Err.Inv Then
                     Read_D67_KAKOU_BD = 15
                     Exit Function
@@ -528,7 +528,7 @@ Partial Public Class PurchaseHistoryForm
             D66_ds = New DataSet
 
             rtn = gcnnMain.ExecuteAdapter(OP_sql.ToString, D66_ds, "")
-            If rtn <> Com01Def.Com01Err.Nom Then
+            If rtn <> Com01Def.Com01Err.Ok Then
                 If rtn = Com01Def.Com01Err.Inv Then
                     Read_D66_KAKOU_ZI = 15
                     Exit Function

@@ -221,7 +221,7 @@ Public Class FRM_F33_003
             Ado = gcnnMain.ExecuteAdapter(SbSqlstr.ToString, dts, "")
             ' Inv is treated as "no matching rows" and gets its own message. Any other non-normal
             ' result is a general failure.
-            If Ado <> Com01Def.Com01Err.Nml Then
+            If Ado <> Com01Def.Com01Err.Ok Then
                 If Ado = Com01Def.Com01Err.Inv Then
                     StrErrMsg = "指定した条件のLOTデータはありませんでした"
                     Exit Sub

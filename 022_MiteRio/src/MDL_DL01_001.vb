@@ -516,7 +516,7 @@ Module MDL_DL01_001
                     PO_ErrMsg = "他の端末または他の処理により削除されています（見積データNo= " _
                                 & mDataNo & "）"
                     Exit Function
-                ElseIf rtn <> Com01Def.Com01Err.Success Then
+                ElseIf rtn <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "見積受注データのロックに失敗しました（受注データNo= " _
                                 & mDataNo & "）"
                     Exit Function
@@ -533,7 +533,7 @@ Module MDL_DL01_001
                                  " AND KAISYA_CD = '" & gstrKaiCd & "'")
 
                 rtn = gcnnMain.RunSql(SbSql.ToString, 0)
-                If rtn <> Com01Def.Com01Err.Success Then
+                If rtn <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "見積書発行フラグの更新に失敗しました（見積データNo= " _
                                 & mDataNo & "）"
                     Exit Function
@@ -605,7 +605,7 @@ Module MDL_DL01_001
                 PO_ErrMsg = "他の端末または他の処理により削除されています（見積データNo= " _
                             + sMdataNo + "）"
                 Exit Function
-            ElseIf rtn <> Com01Def.Com01Err.Success Then
+            ElseIf rtn <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "見積データのロックに失敗しました（見積データNo= " + sMdataNo + "）"
                 Exit Function
             End If
@@ -619,7 +619,7 @@ Module MDL_DL01_001
                          " AND KAISYA_CD = '" + gstrKaiCd + "'")
 
             rtn = gcnnMain.RunSql(sSQL.ToString, 0)
-            If rtn <> Com01Def.Com01Err.Success Then
+            If rtn <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "見積書発行フラグの更新に失敗しました（見積データNo= " + sMdataNo + "）"
                 Exit Function
             End If

@@ -290,7 +290,7 @@ Public Module FK03Mit
             ds = New DataSet
             rtn = FK01.gcnnMain.ExecuteAdapter(strSql, ds, "")
             Select Case rtn
-                Case Com01Def.Com01Err.Suc      ' 成功
+                Case Com01Def.Com01Err.Ok      ' 成功
                 Case Com01Def.Com01Err.Inv      ' 無効操作
                     intRtn = 15
                     Exit Try
@@ -359,7 +359,7 @@ Public Module FK03Mit
             ds = New DataSet
             rtn = FK01.gcnnMain.ExecuteAdapter(strSql, ds, "")
             Select Case rtn
-                Case Com01Def.Com01Err.Suc      ' 成功
+                Case Com01Def.Com01Err.Ok      ' 成功
                 Case Com01Def.Com01Err.Inv      ' 無効操作
                     intRtn = 15
                     Exit Try

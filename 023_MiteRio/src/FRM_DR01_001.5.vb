@@ -451,7 +451,7 @@ Partial Public Class FRM_DR01_001
             '-----------------------------------------------------------
             ds = New System.Data.DataSet()
             cErr = gcnnMain.ExecuteAdapter(strSQL.ToString, ds, "")
-            If cErr <> Com01Def.Com01Err.Suc Then
+            If cErr <> Com01Def.Com01Err.Ok Then
                 If cErr = Com01Def.Com01Err.Inv Then
                     iRtn = 15
                 Else
@@ -548,7 +548,7 @@ Partial Public Class FRM_DR01_001
             '----------------------------------------------
             ds = New System.Data.DataSet()
             cErr = gcnnMain.ExecuteAdapter(strSQL.ToString, ds, "")
-            If cErr <> Com01Def.Com01Err.Suc Then
+            If cErr <> Com01Def.Com01Err.Ok Then
                 If cErr = Com01Def.Com01Err.Inv Then
                     iRtn = 15
                 Else
@@ -681,7 +681,7 @@ Partial Public Class FRM_DR01_001
             '見積もりヘッダーの読込を行う。
             ds = New System.Data.DataSet()
             cErr = gcnnMain.ExecuteAdapter(strSQL.ToString, ds, "")
-            If cErr <> Com01Def.Com01Err.Suc Then
+            If cErr <> Com01Def.Com01Err.Ok Then
                 If cErr = Com01Def.Com01Err.Inv Then
                     iRtn = 15
                 Else

@@ -346,7 +346,7 @@ Module MDL_D15_001
             wErr = gcnnMain.ExecuteAdapter(wSQL, ds)
             ' Inv from ExecuteAdapter is treated as "no rows matched". This exit happens before
             ' the transaction starts, so there is nothing to roll back.
-            If wErr <> Com01Def.Com01Err.Nml Then
+            If wErr <> Com01Def.Com01Err.Ok Then
                 If wErr = Com01Def.Com01Err.Inv Then
                     PO_ErrMsg = "更新対象となる売上データはありませんでした。"
                 Else
@@ -357,7 +357,7 @@ Module MDL_D15_001
 
             'トランザクション開始
             wErr = gcnnMain.BeginTrans()
-            If wErr <> Com01Def.Com01Err.Nml Then
+            If wErr <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 GoTo Exit_Function
             End If

@@ -353,7 +353,7 @@ Public Module FK03Sir
 
             ' Inv gives 15 with an empty message. Any other error gives -255 with a message.
             ' PO_Struct is then left unchanged.
-            If l_comerr <> Com01Def.Com01Err.Suc Then
+            If l_comerr <> Com01Def.Com01Err.Ok Then
                 If l_comerr = Com01Def.Com01Err.Inv Then
                     r = 15
                 Else
@@ -420,7 +420,7 @@ Public Module FK03Sir
             l_ds = New DataSet
             l_comerr = FK01.gcnnMain.ExecuteAdapter(l_sqlStr, l_ds, "")
 
-            If l_comerr <> Com01Def.Com01Err.Suc Then
+            If l_comerr <> Com01Def.Com01Err.Ok Then
                 If l_comerr = Com01Def.Com01Err.Inv Then
                     r = 15
                 Else

@@ -32,7 +32,7 @@ Public Class DueDateConversion
         '-----------------------------------------------------------------------
         Dim intRtn As Integer = -255
         Dim strSql As String = ""
-        Dim Com01RtnCd As DbDefs.Com01Err
+        Dim Com01RtnCd As Com01Def.Com01Err
         Dim TmpDs As DataSet = Nothing
         Dim TmpStruct As DueDateRecord = Nothing
 
@@ -60,7 +60,7 @@ Public Class DueDateConversion
 
             ' Inv means the query succeeded but found no rows. That is reported as 15, not as an
             ' error.
-            If Com01RtnCd = DbDefs.Com01Err.Inv Then
+            If Com01RtnCd = Com01Def.Com01Err.Inv Then
                 intRtn = 15
                 TmpDs.Dispose()
                 TmpDs = Nothing
@@ -143,7 +143,7 @@ Public Class DueDateConversion
         '-----------------------------------------------------------------------
         Dim intRtn As Integer = -255
         Dim strSql As String = ""
-        Dim Com01RtnCd As DbDefs.Com01Err
+        Dim Com01RtnCd As Com01Def.Com01Err
 
         Try
             PO_ErrMsg = ""
@@ -165,7 +165,7 @@ Public Class DueDateConversion
 
             End If
 
-            If Com01RtnCd = DbDefs.Com01Err.Inv Then
+            If Com01RtnCd = Com01Def.Com01Err.Inv Then
                 intRtn = 15
                 Exit Try
 
@@ -245,7 +245,7 @@ Public Class DueDateConversion
         '-----------------------------------------------------------------------
         Dim intRtn As Integer = -255
         Dim strSql As String = ""
-        Dim Com01RtnCd As DbDefs.Com01Err
+        Dim Com01RtnCd As Com01Def.Com01Err
         Dim TmpDs As DataSet = Nothing
 
         Try
@@ -262,7 +262,7 @@ Public Class DueDateConversion
                 Exit Try
             End If
 
-            If Com01RtnCd = DbDefs.Com01Err.Inv Then
+            If Com01RtnCd = Com01Def.Com01Err.Inv Then
                 intRtn = 15
                 TmpDs.Dispose()
                 TmpDs = Nothing
@@ -310,7 +310,7 @@ Public Class DueDateConversion
         Dim intRtn As Integer = -255
         Dim strSql As String = ""
         Dim TransFl As Boolean = False
-        Dim Com01RtnCd As DbDefs.Com01Err
+        Dim Com01RtnCd As Com01Def.Com01Err
 
         Try
             PO_ErrMsg = ""
@@ -349,7 +349,7 @@ Public Class DueDateConversion
             'トランザクション処理フラグがたっている場合はトランザクション開始
             If PI_CanCommit = True Then
                 Com01RtnCd = Db.BeginTrans()
-                If Com01RtnCd <> DbDefs.Com01Err.Ok Then
+                If Com01RtnCd <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
@@ -361,19 +361,19 @@ Public Class DueDateConversion
             Select Case Com01RtnCd
                 ' A duplicate key returns -100 so the caller can tell it apart from a general
                 ' failure (-255).
-                Case DbDefs.Com01Err.PrKeyErr
+                Case Com01Def.Com01Err.PrKeyErr
                     '主キー重複エラーの場合
                     PO_ErrMsg = "他の端末で同じ主キーをもつデータが登録されたため登録できませんでした。"
                     PO_ErrMsg = PO_ErrMsg & "(期日変換マスタ　手形期日[" & PI_AddStruct.KIJITU_MAE & "])"
                     intRtn = -100
                     Exit Try
-                Case DbDefs.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他の端末で処理中のため、追加処理ができませんでした。"
                     PO_ErrMsg = PO_ErrMsg & "(期日変換マスタ　手形期日[" & PI_AddStruct.KIJITU_MAE & "])"
                     intRtn = -115
                     Exit Try
 
-                Case DbDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     'OK
                 Case Else
                     PO_ErrMsg = "期日変換マスタの追加に失敗しました。"
@@ -426,7 +426,7 @@ Public Class DueDateConversion
         Dim intRtn As Integer = -255
         Dim strSql As String = ""
         Dim TransFl As Boolean = False
-        Dim Com01RtnCd As DbDefs.Com01Err
+        Dim Com01RtnCd As Com01Def.Com01Err
         Dim LockRtnCd As Integer
 
         Try
@@ -461,7 +461,7 @@ Public Class DueDateConversion
             'トランザクション処理フラグがたっている場合はトランザクション開始
             If PI_CanCommit = True Then
                 Com01RtnCd = Db.BeginTrans()
-                If Com01RtnCd <> DbDefs.Com01Err.Ok Then
+                If Com01RtnCd <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
@@ -470,12 +470,12 @@ Public Class DueDateConversion
 
             Com01RtnCd = Db.RunSql(strSql, intCnt)
             Select Case Com01RtnCd
-                Case DbDefs.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他の端末で処理中のため、更新処理ができませんでした。"
                     PO_ErrMsg = PO_ErrMsg & "(期日変換マスタ　手形期日[" & PI_UpdStruct.KIJITU_MAE & "])"
                     intRtn = -115
                     Exit Try
-                Case DbDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     '更新件数チェック
                     If intCnt <> 1 Then
                         PO_ErrMsg = "更新データがありませんでした。"
@@ -527,7 +527,7 @@ Public Class DueDateConversion
         Dim intRtn As Integer = -255
         Dim strSql As String = ""
         Dim TransFl As Boolean = False
-        Dim Com01RtnCd As DbDefs.Com01Err
+        Dim Com01RtnCd As Com01Def.Com01Err
 
         Try
             PO_ErrMsg = ""
@@ -543,7 +543,7 @@ Public Class DueDateConversion
             'トランザクション処理フラグがたっている場合はトランザクション開始
             If PI_CanCommit = True Then
                 Com01RtnCd = Db.BeginTrans()
-                If Com01RtnCd <> DbDefs.Com01Err.Ok Then
+                If Com01RtnCd <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
@@ -552,12 +552,12 @@ Public Class DueDateConversion
 
             Com01RtnCd = Db.RunSql(strSql, 0)
             Select Case Com01RtnCd
-                Case DbDefs.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他の端末で処理中のため、更新処理ができませんでした。"
                     PO_ErrMsg = PO_ErrMsg & "(期日変換マスタ　手形期日[" & PI_KijituMae & "])"
                     intRtn = -115
                     Exit Try
-                Case DbDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     'OK
                 Case Else
                     PO_ErrMsg = "期日変換マスタの更新に失敗しました。"
@@ -604,7 +604,7 @@ Public Class DueDateConversion
         '-----------------------------------------------------------------------
         Dim intRtn As Integer = -255
         Dim strSql As String = ""
-        Dim Com01RtnCd As DbDefs.Com01Err
+        Dim Com01RtnCd As Com01Def.Com01Err
         Dim TmpDs As DataSet = Nothing
 
         Try
@@ -620,12 +620,12 @@ Public Class DueDateConversion
             TmpDs = New DataSet
             Com01RtnCd = Db.ExecuteAdapter(strSql, TmpDs, "")
             Select Case Com01RtnCd
-                Case DbDefs.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他の端末で処理中のため更新できません。"
                     PO_ErrMsg = PO_ErrMsg & "(期日変換マスタ　手形期日[" & PI_KijituMae & "])"
                     Exit Try
 
-                Case DbDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     '前処理カウンタチェック（指定がある場合）
                     If PI_OldCnter <> -1 Then
                         ' The counter is compared only when the query returned a row (Ok). No row
@@ -638,7 +638,7 @@ Public Class DueDateConversion
                         End If
                     End If
 
-                Case DbDefs.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     PO_ErrMsg = "他の端末により削除されています。"
                     PO_ErrMsg = PO_ErrMsg & "(期日変換マスタ　手形期日[" & PI_KijituMae & "])"
                     intRtn = -150

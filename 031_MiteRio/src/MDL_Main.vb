@@ -56,13 +56,13 @@ Module MDL_Main
                 ' This must run before the first window is created, or it throws.
                 Application.SetCompatibleTextRenderingDefault(False)
 
-                FkGlobals.gstrPgID = C_PG_ID  '起動時PGのID設定
+                FK01.gstrPgID = C_PG_ID  '起動時PGのID設定
 
-                If FkGlobals.FK01_Initialize(True, wkMsg) <> 0 Then
+                If FK01.FK01_Initialize(True, wkMsg) <> 0 Then
                     ' Finally still releases the mutex and shows wkMsg.
                     Return
                 End If
-                FkGlobals.FK01_WriteOpeLog("起動", "")
+                FK01.FK01_WriteOpeLog("起動", "")
 
                 Dim frmMain As ProductionHistoryForm = New ProductionHistoryForm
                 ' DialogResult is None unless the constructor set it. Abort means the form gave up
@@ -72,7 +72,7 @@ Module MDL_Main
                 Else
                     Application.Run(frmMain)
                 End If
-                FkGlobals.FK01_Finalize()
+                FK01.FK01_Finalize()
             End If
 
         Catch ex As Exception

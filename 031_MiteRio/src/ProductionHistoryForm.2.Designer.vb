@@ -1,6 +1,6 @@
 Imports GrapeCity.Win.Editors
 Partial Class ProductionHistoryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     Friend WithEvents Ani_ProgressRev1 As Ani_ProgressRev
     Friend WithEvents grpKey As System.Windows.Forms.GroupBox

@@ -3,7 +3,7 @@ Option Explicit On
 Imports GrapeCity.Win.Editors
 
 Partial Public Class ProductionHistoryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     Private m_bAutoDenpyoBox As Boolean = False
     Private m_nDataNo As Int32 = 0
@@ -42,7 +42,7 @@ Public Sub New()
 
 
         ' The product master is created only after the spread setup succeeded.
-        _productMaster = New ProductMaster(gcnnMain)
+        _productMaster = New CLS_M52_Hin(gcnnMain)
 
 
     Catch ex As Exception
@@ -290,7 +290,7 @@ End Sub
 Private Sub NrmCtl_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles btnMemo.KeyDown
     '編集可能コントロールでEnter＝次のコントロールへ
 
-    If ControlDefinitions.GetCustomControlIsDroppedDown(sender) = True Then
+    If CtlDef.GetCustomControlIsDroppedDown(sender) = True Then
         Exit Sub
     End If
 
@@ -531,11 +531,11 @@ Private Sub btnMemo_Click(sender As System.Object, e As System.EventArgs) Handle
 End Sub
 
 
-Private Sub spd1_EnabledChanged(sender As System.Object, e As System.EventArgs) Handles spd1.EnabledChanged
+Private Sub spd1_EnabledChanged(sender As System.Object, e As System.EventArgs) Handles DetailSpread.EnabledChanged
 
 End Sub
 
-Private Sub spd1_GotFocus(sender As System.Object, e As System.EventArgs) Handles spd1.GotFocus
+Private Sub spd1_GotFocus(sender As System.Object, e As System.EventArgs) Handles DetailSpread.GotFocus
     Call Me.ShowSetumei(DirectCast(sender, Control).Name, -1, -1)
 End Sub
 

@@ -4,7 +4,7 @@ Imports FarPoint.Win
 
 
 Partial Public Class ProductionHistoryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "定数定義"
     Private Const C_STYLENAME_CHK As String = "styChk"                                      'ヘッダー（セルスタイル名）
@@ -110,17 +110,17 @@ Partial Public Class ProductionHistoryForm
                 Exit Try
             End If
             ' The decimal places for quantity, weight, length and unit price are read from
-            ' FkGlobals at this moment. Those settings must be loaded before the styles are built,
+            ' FK01 at this moment. Those settings must be loaded before the styles are built,
             ' and a later change does not reach these styles.
-            If SpdComm.AddNamedStyle_Currency(DetailSpread, C_STYLENAME_SUR, FkGlobals.gKetaSUR_SYOSU_DISP, -9999999, 9999999, True, PO_ErrMsg, True, True, True,
+            If SpdComm.AddNamedStyle_Currency(DetailSpread, C_STYLENAME_SUR, FK01.gKetaSUR_SYOSU_DISP, -9999999, 9999999, True, PO_ErrMsg, True, True, True,
                                           Spread.CellHorizontalAlignment.Right, Spread.CellVerticalAlignment.Center, Spread.CellType.LeadingZero.UseRegional) <> 0 Then
                 Exit Try
             End If
-            If SpdComm.AddNamedStyle_Currency(DetailSpread, C_STYLENAME_JUR, FkGlobals.gKetaJUR_SYOSU_DISP, -9999999, 9999999, True, PO_ErrMsg, True, True, True,
+            If SpdComm.AddNamedStyle_Currency(DetailSpread, C_STYLENAME_JUR, FK01.gKetaJUR_SYOSU_DISP, -9999999, 9999999, True, PO_ErrMsg, True, True, True,
                                           Spread.CellHorizontalAlignment.Right, Spread.CellVerticalAlignment.Center, Spread.CellType.LeadingZero.UseRegional) <> 0 Then
                 Exit Try
             End If
-            If SpdComm.AddNamedStyle_Currency(DetailSpread, C_STYLENAME_NAGASA, FkGlobals.gKetaNAGASA_SYOSU_DISP, -9999999, 9999999, True, PO_ErrMsg, True, True, True,
+            If SpdComm.AddNamedStyle_Currency(DetailSpread, C_STYLENAME_NAGASA, FK01.gKetaNAGASA_SYOSU_DISP, -9999999, 9999999, True, PO_ErrMsg, True, True, True,
                                           Spread.CellHorizontalAlignment.Right, Spread.CellVerticalAlignment.Center, Spread.CellType.LeadingZero.UseRegional) <> 0 Then
                 Exit Try
             End If
@@ -134,7 +134,7 @@ Partial Public Class ProductionHistoryForm
                                           Spread.CellHorizontalAlignment.Right, Spread.CellVerticalAlignment.Center, Spread.CellType.LeadingZero.UseRegional) <> 0 Then
                 Exit Try
             End If
-            If SpdComm.AddNamedStyle_Currency(DetailSpread, C_STYLENAME_TANKA, FkGlobals.gKetaTANKA_SYOSU_DISP, -999999999, 999999999, True, PO_ErrMsg, True, True, True,
+            If SpdComm.AddNamedStyle_Currency(DetailSpread, C_STYLENAME_TANKA, FK01.gKetaTANKA_SYOSU_DISP, -999999999, 999999999, True, PO_ErrMsg, True, True, True,
                                           Spread.CellHorizontalAlignment.Right, Spread.CellVerticalAlignment.Center, Spread.CellType.LeadingZero.UseRegional) <> 0 Then
                 Exit Try
             End If
@@ -165,11 +165,11 @@ Partial Public Class ProductionHistoryForm
                 .DanSuu = 4                     '４段
                 .ColCnt_Dsp = 0
                 .ColCnt_All = 0
-                .FldCnt_Dsp = FieldId.SMART_shome - FieldId.BD_FK_LOT_LINE_NO + 1
+                .FldCnt_Dsp = FieldId.CHECK_MK - FieldId.HIN_CD + 1
                 ' Fld is indexed by the FieldId value itself, but its size is counted from
-                ' BD_FK_LOT_LINE_NO. The enum must therefore start at zero and run without gaps up
-                ' to BD_FK_LOT_shomeisho_no_renban, or the last Fld(ii) falls outside the array.
-                .FldCnt_All = FieldId.BD_FK_LOT_shomeisho_no_renban - FieldId.BD_FK_LOT_LINE_NO + 1
+                ' HIN_CD. The enum must therefore start at zero and run without gaps up
+                ' to Dummy, or the last Fld(ii) falls outside the array.
+                .FldCnt_All = FieldId.Dummy - FieldId.HIN_CD + 1
                 'インデックスは0からFldCnt_All未満までが対象（FldCnt_Allを用いて最大数を取得する場合は、「.FldCnt_All - 1」とする）
                 ReDim .Fld(.FldCnt_All - 1)
                 .BlankCellStyleNm = C_STYLENAME_TEXT        '読込時にセルが空だった場合に適用するセルスタイル名
@@ -177,7 +177,7 @@ Partial Public Class ProductionHistoryForm
             End With
 
             Dim ii As Integer
-            For ii = FieldId.BD_FK_LOT_LINE_NO To FieldId.SMART_shome
+            For ii = FieldId.HIN_CD To FieldId.CHECK_MK
                 With m_SpdInfo.Fld(ii)
                     '全てのプロパティを既定値で初期化
                     .Initialize()
@@ -196,302 +196,302 @@ Partial Public Class ProductionHistoryForm
 
                     '項目ごとの個別設定
                     Select Case ii
-                        Case FieldId.BD_FK_LOT_LINE_NO
+                        Case FieldId.HIN_CD
                             .Retu = 0
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case FieldId.LBL_FK_CH_KEY_NM
+                        Case FieldId.HIN_NM
                             .Retu = 0
                             .Dan = 3
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case FieldId.BD_FK_LOT_LOT_NO
+                        Case FieldId.LOT_NO
                             .Retu = 1
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case FieldId.BD_FK_LOT_LOT_RENBAN
+                        Case FieldId.LOT_RENBAN
                             .Retu = 1
                             .Dan = 3
                             .CellStyleNm = C_STYLENAME_TEXT_RIGHT
                             .ValueAsNewRow = ""
 
-                        Case FieldId.SMART_ES_SOKO
+                        Case FieldId.Z_SOUKO_CD
                             .Retu = 2
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case FieldId.SMART_ES_KANSAF
+                        Case FieldId.K_SOUKO_CD
                             .Retu = 2
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case FieldId.SMART_HN_KANSAF
+                        Case FieldId.N_SOUKO_CD
                             .Retu = 2
                             .Dan = 2
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case FieldId.SMART_HN_SOKO
+                        Case FieldId.Z_SOUKO_RM
                             .Retu = 3
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case FieldId.SMART_ES_SHOMEI_SAIF
+                        Case FieldId.K_SOUKO_RM
                             .Retu = 3
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case FieldId.SMART_HN_SHOMEI_SAIF
+                        Case FieldId.N_SOUKO_RM
                             .Retu = 3
                             .Dan = 2
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case FieldId.SMART_YS_SUNPOUKAKO_TENKAISUN4D
+                        Case FieldId.Z_SUNPOU_1
                             .Retu = 4
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_SUNPOU
                             .ValueAsNewRow = 0
 
-                        Case FieldId.SMART_YS_KAKOGO_SKNP_SOKUTEI_KOMOKU_HISTNAID_01
+                        Case FieldId.Z_SUNPOU_2
                             .Retu = 5
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_SUNPOU
                             .ValueAsNewRow = 0
 
-                        Case FieldId.SMART_YS_KAKOGO_SKNP_SOKUTEI_KOMOKU_SETT_C1_10
+                        Case FieldId.Z_SUNPOU_3
                             .Retu = 6
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_SUNPOU
                             .ValueAsNewRow = 0
 
-                        Case FieldId.SMART_YS_TEST_WEIGHT_0D
+                        Case FieldId.Z_SUNPOU_4
                             .Retu = 7
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_SUNPOU
 
-                        Case FieldId.SMART_YS_SUNPOUKAKO_TENKAISUN4D2
+                        Case FieldId.K_SUNPOU_1
                             .Retu = 4
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_SUNPOU
                             .ValueAsNewRow = 0
 
-                        Case FieldId.SMART_YS_KAKOGO_SKNP_SOKUTEI_KOMOKU_HISTNAID_02
+                        Case FieldId.K_SUNPOU_2
                             .Retu = 5
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_SUNPOU
                             .ValueAsNewRow = 0
 
-                        Case FieldId.SMART_YS_KAKOGO_SKNP_SOKUTEI_KOMOKU_SETT_C1_12
+                        Case FieldId.K_SUNPOU_3
                             .Retu = 6
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_SUNPOU
                             .ValueAsNewRow = 0
 
-                        Case FieldId.SMART_YS_TEST_WEIGHT_1D
+                        Case FieldId.K_SUNPOU_4
                             .Retu = 7
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_SUNPOU
 
-                        Case FieldId.SMART_YS_SUNPOUKAKO_TENKAISUN4D3
+                        Case FieldId.N_SUNPOU_1
                             .Retu = 4
                             .Dan = 2
                             .CellStyleNm = C_STYLENAME_SUNPOU
                             .ValueAsNewRow = 0
 
-                        Case FieldId.SMART_YS_KAKOGO_SKNP_SOKUTEI_KOMOKU_HISTNAID_03
+                        Case FieldId.N_SUNPOU_2
                             .Retu = 5
                             .Dan = 2
                             .CellStyleNm = C_STYLENAME_SUNPOU
                             .ValueAsNewRow = 0
 
-                        Case FieldId.SMART_YS_KAKOGO_SKNP_SOKUTEI_KOMOKU_SETT_C1_14
+                        Case FieldId.N_SUNPOU_3
                             .Retu = 6
                             .Dan = 2
                             .CellStyleNm = C_STYLENAME_SUNPOU
                             .ValueAsNewRow = 0
 
-                        Case FieldId.SMART_YS_TEST_WEIGHT_2D
+                        Case FieldId.N_SUNPOU_4
                             .Retu = 7
                             .Dan = 2
                             .CellStyleNm = C_STYLENAME_SUNPOU
                             .ValueAsNewRow = 0
 
-                        Case FieldId.SMART_MIIRI
+                        Case FieldId.Z_TANI_JUR
                             .Retu = 8
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TANIJUR
                             .ValueAsNewRow = 0
 
-                        Case FieldId.SMART_TEIKEI_SA
+                        Case FieldId.K_TANI_JUR
                             .Retu = 8
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TANIJUR
                             .ValueAsNewRow = 0
 
-                        Case FieldId.SMART_TAIRYOU
+                        Case FieldId.N_TANI_JUR
                             .Retu = 8
                             .Dan = 2
                             .CellStyleNm = C_STYLENAME_TANIJUR
                             .ValueAsNewRow = 0
 
-                        Case FieldId.SMART_YS_HASU_SURYO2D
+                        Case FieldId.K_KOUSEI_INSU
                             .Retu = 9
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_KIN
                             .ValueAsNewRow = 0
 
-                        Case FieldId.SMART_SekkoSuryo0D
+                        Case FieldId.Z_INSU
                             .Retu = 10
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_SUR
                             .ValueAsNewRow = 0D
 
-                        Case FieldId.SMART_SekkoSuryo1D
+                        Case FieldId.K_INSU
                             .Retu = 10
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_SUR
                             .ValueAsNewRow = 0D
 
-                        Case FieldId.SMART_SekkoSuryo2D
+                        Case FieldId.N_INSU
                             .Retu = 10
                             .Dan = 2
                             .CellStyleNm = C_STYLENAME_SUR
                             .ValueAsNewRow = 0D
 
-                        ' The span of 3 covers columns 11 to 13 in tiers 0 to 2. SMART_RyouKotei,
-                        ' SMART_ZaiRyou and SMART_shome sit under it in tier 3, one column each.
-                        Case FieldId.SMART_SapSuryo0D
+                        ' The span of 3 covers columns 11 to 13 in tiers 0 to 2. TANI_NM,
+                        ' HIN_SYU_RM and CHECK_MK sit under it in tier 3, one column each.
+                        Case FieldId.Z_JUR
                             .Retu = 11
                             .Dan = 0
                             .ColSpan = 3
                             .CellStyleNm = C_STYLENAME_JUR
                             .ValueAsNewRow = 0D
 
-                        Case FieldId.SMART_SapSuryo1D
+                        Case FieldId.K_JUR
                             .Retu = 11
                             .Dan = 1
                             .ColSpan = 3
                             .CellStyleNm = C_STYLENAME_JUR
                             .ValueAsNewRow = 0D
 
-                        Case FieldId.SMART_SapSuryo2D
+                        Case FieldId.N_JUR
                             .Retu = 11
                             .Dan = 2
                             .ColSpan = 3
                             .CellStyleNm = C_STYLENAME_JUR
                             .ValueAsNewRow = 0D
 
-                        Case FieldId.SMART_KONSEKI
+                        Case FieldId.Z_G_TANKA_KBN
                             .Retu = 14
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = 0D
 
-                        Case FieldId.SMART_KONYORO
+                        Case FieldId.K_G_TANKA_KBN
                             .Retu = 14
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = 0D
 
-                        Case FieldId.SMART_TENSEKI
+                        Case FieldId.N_G_TANKA_KBN
                             .Retu = 14
                             .Dan = 2
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = 0D
 
-                        Case FieldId.SMART_TanKa0D
+                        Case FieldId.Z_TANKA
                             .Retu = 15
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TANKA
                             .ValueAsNewRow = 0D
 
-                        Case FieldId.SMART_TanKa1D
+                        Case FieldId.K_TANKA
                             .Retu = 15
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TANKA
                             .ValueAsNewRow = 0D
 
-                        Case FieldId.SMART_TANKA2D
+                        Case FieldId.N_TANKA
                             .Retu = 15
                             .Dan = 2
                             .CellStyleNm = C_STYLENAME_TANKA
                             .ValueAsNewRow = 0D
 
-                        Case FieldId.SMART_KINGAKU_S
+                        Case FieldId.Z_KIN
                             .Retu = 16
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_KIN
                             .ValueAsNewRow = 0D
 
-                        Case FieldId.SMART_KINGAKU_J
+                        Case FieldId.K_KIN
                             .Retu = 16
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_KIN
                             .ValueAsNewRow = 0D
 
-                        Case FieldId.SMART_KINGAKU_H
+                        Case FieldId.N_KIN
                             .Retu = 16
                             .Dan = 2
                             .CellStyleNm = C_STYLENAME_KIN
                             .ValueAsNewRow = 0D
 
-                        Case FieldId.SMART_YS_HIN_CODE
+                        Case FieldId.KIKAKU
                             .Retu = 2
                             .Dan = 3
                             .ColSpan = 2
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case FieldId.SMART_YS_TEST_TANI
+                        Case FieldId.BIKOU
                             .Retu = 4
                             .Dan = 3
                             .ColSpan = 3
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case FieldId.SMART_KONYO_TANI
+                        Case FieldId.SIRSK_CD
                             .Retu = 7
                             .Dan = 3
                             .ColSpan = 2
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case FieldId.SMART_RYOU_TEKIYOU
+                        Case FieldId.SIRSK_RM
                             .Retu = 9
                             .Dan = 3
                             .ColSpan = 2
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case FieldId.SMART_RyouKotei
+                        Case FieldId.TANI_NM
                             .Retu = 11
                             .Dan = 3
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case FieldId.SMART_ZaiRyou
+                        Case FieldId.HIN_SYU_RM
                             .Retu = 12
                             .Dan = 3
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case FieldId.SMART_shome
+                        Case FieldId.CHECK_MK
                             .Retu = 13
                             .Dan = 3
                             .CellStyleNm = C_STYLENAME_CHK
                             .ValueAsNewRow = False
 
-                        ' Every FieldId from BD_FK_LOT_LINE_NO to SMART_shome needs a Case here. A
+                        ' Every FieldId from HIN_CD to CHECK_MK needs a Case here. A
                         ' value without one stops setup and returns -255 with this message.
                         Case Else
                             PO_ErrMsg = "スプレッド項目情報の設定ロジックに不具合がありました。（→ SetSpdFldInfo）" & vbCrLf & _
@@ -500,7 +500,7 @@ Partial Public Class ProductionHistoryForm
                     End Select
 
                     ' ColCnt_Dsp ends as the largest Retu + ColSpan over all displayed fields. For
-                    ' example, SMART_SapSuryo0D at column 11 with span 3 needs 14 columns.
+                    ' example, Z_JUR at column 11 with span 3 needs 14 columns.
                     ' ColCnt_All is kept equal here so that hidden fields start right after the
                     ' displayed ones.
                     If .Retu + .ColSpan > m_SpdInfo.ColCnt_Dsp Then
@@ -517,7 +517,7 @@ Partial Public Class ProductionHistoryForm
             WkDan = -1
             ' Hidden fields are packed after the displayed columns, filling tiers 0 to 3 before
             ' moving right. With the single field here, the result is column ColCnt_Dsp, tier 0.
-            For ii = FieldId.BD_FK_LOT_shomeisho_no_renban To FieldId.BD_FK_LOT_shomeisho_no_renban
+            For ii = FieldId.Dummy To FieldId.Dummy
                 ' WkDan starts at -1 so that the first hidden field lands in tier 0.
                 WkDan = WkDan + 1
                 ' The wrap at tier 3 matches DanSuu = 4. Changing the tier count means changing
@@ -543,10 +543,10 @@ Partial Public Class ProductionHistoryForm
                     .CanEditAsNewRow = False
 
                     Select Case ii
-                        Case FieldId.BD_FK_LOT_shomeisho_no_renban
+                        Case FieldId.Dummy
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = 0
-                        ' Only BD_FK_LOT_shomeisho_no_renban is expected in the hidden range. Any
+                        ' Only Dummy is expected in the hidden range. Any
                         ' other value stops setup the same way.
                         Case Else
                             PO_ErrMsg = "スプレッド項目情報の設定ロジックに不具合がありました。（→ SetSpdFldInfo）" & vbCrLf & _
@@ -585,7 +585,7 @@ Partial Public Class ProductionHistoryForm
             SkipCtrlNmList.Clear()
 
             ' The skip list is empty, so no control is excluded from shortcut assignment.
-            ControlDefinitions.SetShortcuts(Me, GcShortcut1, SkipCtrlNmList.ToArray, False)
+            CtlDef.SetShortcuts(Me, GcShortcut1, SkipCtrlNmList.ToArray, False)
 
             RtnCode = 0
         Catch ex As Exception
@@ -611,11 +611,11 @@ Partial Public Class ProductionHistoryForm
             PO_ErrMsg = ""
 
             '生産ロットとして使用する項目を決定
-            If FkGlobals.gunyLOT_YOUHI <> FkDefinitions.genmLotYouhi.Need Then
+            If FK01.gunyLOT_YOUHI <> FKDef.genmLotYouhi.Need Then
                 '標準ロット要否[Y]≠必要[1]（必要[1]=必ず使う）
 
                 'ロット情報使用しない場合、ロット情報入力位置を非表示
-                With m_SpdInfo.Fld(FieldId.BD_FK_LOT_LOT_NO)
+                With m_SpdInfo.Fld(FieldId.LOT_NO)
                     ' The lot fields are hidden for every setting other than Need, including any
                     ' optional setting. Both lot fields are the only ones in column 1, so that
                     ' column disappears in SpdInitialize.
@@ -623,7 +623,7 @@ Partial Public Class ProductionHistoryForm
                     .IsDisp = False
                     .IsSkip = True
                 End With
-                With m_SpdInfo.Fld(FieldId.BD_FK_LOT_LOT_RENBAN)
+                With m_SpdInfo.Fld(FieldId.LOT_RENBAN)
                     .IsYuko = False
                     .IsDisp = False
                     .IsSkip = True
@@ -660,28 +660,28 @@ Partial Public Class ProductionHistoryForm
             'ByRef変数の初期化
             PO_ErrMsg = ""
 
-            With m_SpdInfo.Fld(FieldId.SMART_YS_HIN_CODE)
+            With m_SpdInfo.Fld(FieldId.KIKAKU)
                 ' The title goes in header row Dan - 1, which is row 2 for this tier 3 field. The
                 ' column header must have at least Dan rows.
-                spd1_Main.ColumnHeader.Cells(.Dan - 1, .Retu).Value = FkGlobals.gstrKIKAKU_TITLE
+                spd1_Main.ColumnHeader.Cells(.Dan - 1, .Retu).Value = FK01.gstrKIKAKU_TITLE
             End With
 
             '運用設定[倉庫]'
-            If FkGlobals.gunyUSE_SOUKO <> FkDefinitions.genmKyokaKbn.Ari Then
+            If FK01.gunyUSE_SOUKO <> FKDef.genmKyokaKbn.Ari Then
                 '倉庫を使用しない場合、倉庫の表示位置を非表示
-                With m_SpdInfo.Fld(FieldId.SMART_ES_SOKO)
+                With m_SpdInfo.Fld(FieldId.Z_SOUKO_CD)
                     .IsYuko = False
                     .IsDisp = False
                     .IsSkip = True
                     ' Column 2 still holds the tier 1 and tier 2 fields and the spanning
-                    ' SMART_YS_HIN_CODE, so the column stays visible. Only the warehouse field and
+                    ' KIKAKU, so the column stays visible. Only the warehouse field and
                     ' its header text go away.
                     spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""
                 End With
 
-                ' Column 3 also stays visible, since SMART_ES_SHOMEI_SAIF and the span of
-                ' SMART_YS_HIN_CODE still use it.
-                With m_SpdInfo.Fld(FieldId.SMART_HN_SOKO)
+                ' Column 3 also stays visible, since K_SOUKO_RM and the span of
+                ' KIKAKU still use it.
+                With m_SpdInfo.Fld(FieldId.Z_SOUKO_RM)
                     .IsYuko = False
                     .IsDisp = False
                     .IsSkip = True
@@ -689,13 +689,13 @@ Partial Public Class ProductionHistoryForm
             End If
 
             '工業納品使用不可
-            If FkGlobals.gkinoPRD_INPUT_KOU_ROW = False Then
-                With m_SpdInfo.Fld(FieldId.SMART_YS_HASU_SURYO2D)
+            If FK01.gkinoPRD_INPUT_KOU_ROW = False Then
+                With m_SpdInfo.Fld(FieldId.K_KOUSEI_INSU)
                     .IsYuko = False
                     .IsDisp = False
                     .IsSkip = True
                     ' Header row Dan - 1 is row 0 for this tier 1 field. Column 9 stays visible
-                    ' because SMART_RYOU_TEKIYOU in tier 3 still occupies it.
+                    ' because SIRSK_RM in tier 3 still occupies it.
                     spd1_Main.ColumnHeader.Cells(.Dan - 1, .Retu).Value = ""
                 End With
             End If
@@ -845,9 +845,9 @@ Partial Public Class ProductionHistoryForm
 
                 ' This reads IsDisp as it is at call time. DispSetting_By_Unyou and
                 ' DispSetting_By_DenpyoKinou must run before this so the fields they turn off also
-                ' hide their columns. The loop stops before BD_FK_LOT_shomeisho_no_renban because
+                ' hide their columns. The loop stops before Dummy because
                 ' hidden fields sit at or beyond ColCnt_Dsp, outside WK_Retu_Disp.
-                For jj = FieldId.BD_FK_LOT_LINE_NO To FieldId.BD_FK_LOT_shomeisho_no_renban - 1
+                For jj = FieldId.HIN_CD To FieldId.Dummy - 1
                     With m_SpdInfo.Fld(jj)
                         If .IsDisp Then '表示する値のみここに入ってくる
                             WK_Retu = .Retu         '何列目か

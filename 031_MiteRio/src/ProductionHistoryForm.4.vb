@@ -1,5 +1,5 @@
 Partial Class ProductionHistoryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "変数"
     '-----------------------------------
@@ -30,7 +30,7 @@ Partial Class ProductionHistoryForm
                     With HistoryPanel : .Enabled = False : .Visible = False : End With
                     MaintenanceProgramIdLabel.Visible = False
                     MaintenancePcNameLabel.Visible = False
-                    SyoriBtnChg(SyoriBtnIdxCom.F6, CommonFormBase.SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(SyoriBtnIdxCom.F6, FRM_COM01_001.SyoriBtnState.OutOfUse)
 
                 Case MyMode.KeyInp
                     With grpKey : .Enabled = True : .Visible = True : End With
@@ -40,7 +40,7 @@ Partial Class ProductionHistoryForm
                     With HistoryPanel : .Enabled = False : .Visible = False : End With
                     MaintenanceProgramIdLabel.Visible = False
                     MaintenancePcNameLabel.Visible = False
-                    SyoriBtnChg(SyoriBtnIdxCom.F6, CommonFormBase.SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(SyoriBtnIdxCom.F6, FRM_COM01_001.SyoriBtnState.OutOfUse)
 
                 Case MyMode.RirekiDsp
                     With grpKey : .Enabled = True : .Visible = True : End With
@@ -50,7 +50,7 @@ Partial Class ProductionHistoryForm
                     With HistoryPanel : .Enabled = True : .Visible = True : End With
                     MaintenanceProgramIdLabel.Visible = True
                     MaintenancePcNameLabel.Visible = True
-                    SyoriBtnChg(SyoriBtnIdxCom.F6, CommonFormBase.SyoriBtnState.CanUse)
+                    SyoriBtnChg(SyoriBtnIdxCom.F6, FRM_COM01_001.SyoriBtnState.CanUse)
 
                 Case MyMode.QuickDsp
                     With grpKey : .Enabled = True : .Visible = True : End With
@@ -60,7 +60,7 @@ Partial Class ProductionHistoryForm
                     With HistoryPanel : .Enabled = False : .Visible = False : End With
                     MaintenanceProgramIdLabel.Visible = True
                     MaintenancePcNameLabel.Visible = True
-                    SyoriBtnChg(SyoriBtnIdxCom.F6, CommonFormBase.SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(SyoriBtnIdxCom.F6, FRM_COM01_001.SyoriBtnState.OutOfUse)
 
 
                 Case Else
@@ -252,7 +252,7 @@ Partial Class ProductionHistoryForm
 
             ' Written before the checks, so an entry is logged even when the slip turns out not to
             ' exist.
-            FkGlobals.FK01_WriteOpeLog("表示", "生産No: " & txtDenNo.Text & ",  完成品コード: " & lblKanseihinCd.Text)
+            FK01.FK01_WriteOpeLog("表示", "生産No: " & txtDenNo.Text & ",  完成品コード: " & lblKanseihinCd.Text)
 
             '----------------------------------------------------------------------
             '   画面クリア処理
@@ -364,7 +364,7 @@ Partial Class ProductionHistoryForm
             ' lines from.
             Dim HdFix As HeaderRecord = m_Rireki(0)        '確定している内容をテンポラリへコピー
 
-            SlipDateLabel.Text = DateFormatter.ToYMDFormat(HdFix.DEN_YMD, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD)     '伝票日付（西暦）
+            SlipDateLabel.Text = Com06.ToYMDFormat(HdFix.DEN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD)     '伝票日付（西暦）
             lblTanCd.Text = HdFix.TAN_CD                    '担当者コード
             lblTanRm.Text = HdFix.TAN_RM                    '担当者名略称
             BusinessNameLabel.Text = HdFix.JIGYOU_RM        '事業所名略称
@@ -374,19 +374,19 @@ Partial Class ProductionHistoryForm
             End If
             ' A state other than these three checks no radio button.
             Select Case HdFix.PRD_STATE
-                Case FkDefinitions.genmPrdState.Mi
+                Case FKDef.genmPrdState.Mi
                     radPrdState_Mi.Checked = True
 
-                Case FkDefinitions.genmPrdState.Start
+                Case FKDef.genmPrdState.Start
                     radPrdState_Start.Checked = True
 
-                Case FkDefinitions.genmPrdState.Finish
+                Case FKDef.genmPrdState.Finish
                     radPrdState_Finish.Checked = True
 
             End Select
-            PlannedDateLabel.Text = DateFormatter.ToYMDFormat(HdFix.YOTEI_YMD, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD)   '予定日
-            lblStartYmd.Text = DateFormatter.ToYMDFormat(HdFix.START_YMD, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD)   '開始日
-            lblEndYmd.Text = DateFormatter.ToYMDFormat(HdFix.END_YMD, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD)       '終了日
+            PlannedDateLabel.Text = Com06.ToYMDFormat(HdFix.YOTEI_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD)   '予定日
+            lblStartYmd.Text = Com06.ToYMDFormat(HdFix.START_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD)   '開始日
+            lblEndYmd.Text = Com06.ToYMDFormat(HdFix.END_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD)       '終了日
 
             lblSoukoCd.Text = HdFix.SOUKO_CD                        '倉庫コード
             lblSoukoRm.Text = HdFix.SOUKO_RM                        '倉庫名略称
@@ -407,10 +407,10 @@ Partial Class ProductionHistoryForm
             g_sMemo = HdFix.MEMO                                      'メモ
             If HdFix.MEMO.Trim = "" Then
                 btnMemo.Text = "メモ 無"
-                btnMemo.BackColor = ControlDefinitions.btnColorMemoOff
+                btnMemo.BackColor = CtlDef.btnColorMemoOff
             Else
                 btnMemo.Text = "メモ 有"
-                btnMemo.BackColor = ControlDefinitions.btnColorMemoOn
+                btnMemo.BackColor = CtlDef.btnColorMemoOn
             End If
 
             ' CR and LF are each replaced by one space, so "A" CRLF "B" becomes "A  B" with two

@@ -2,7 +2,7 @@ Option Explicit On
 Imports FarPoint.Win.Spread
 
 Partial Public Class ProductionHistoryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 
     '*-------------------------------------------------------------------------------

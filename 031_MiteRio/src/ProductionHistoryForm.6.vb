@@ -3,7 +3,7 @@ Imports FarPoint.Win.Spread.CellType
 Imports GrapeCity.Win.Editors
 
 Partial Public Class ProductionHistoryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '******************************************************************************
     '作  成  日  :  2023/04/18
@@ -97,7 +97,7 @@ Partial Public Class ProductionHistoryForm
                     DtlData.Fld_2 = PI_DataLst(ii).DEN_YMD
                     ' Only an eight-character value is reformatted with slashes. Any other length,
                     ' including empty, is shown as given.
-                    If DtlData.Fld_2.Length = 8 Then DtlData.Fld_2 = ToYMDFormat(DtlData.Fld_2, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD)
+                    If DtlData.Fld_2.Length = 8 Then DtlData.Fld_2 = ToYMDFormat(DtlData.Fld_2, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
                     DtlData.Fld_3 = PI_DataLst(ii).JYU_NO
                     DtlData.Fld_4 = PI_DataLst(ii).KANSEIHIN_NM1
                     DtlData.Fld_5 = PI_DataLst(ii).KANSEIHIN_NM2
@@ -151,7 +151,7 @@ Partial Public Class ProductionHistoryForm
             With m_Rireki(m_nRirekiPos)
 
                 'ヘッダページの値設定
-                SlipDateLabel.Text = ToYMDFormat(.DEN_YMD, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD)
+                SlipDateLabel.Text = ToYMDFormat(.DEN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
                 lblTanCd.Text = .TAN_CD
                 lblTanRm.Text = .TAN_RM
                 BusinessNameLabel.Text = .JIGYOU_RM
@@ -163,17 +163,17 @@ Partial Public Class ProductionHistoryForm
 
                 ' A PRD_STATE outside these three values changes no radio button.
                 Select Case .PRD_STATE
-                    Case FkDefinitions.genmPrdState.Mi
+                    Case FKDef.genmPrdState.Mi
                         radPrdState_Mi.Checked = True
-                    Case FkDefinitions.genmPrdState.Start
+                    Case FKDef.genmPrdState.Start
                         radPrdState_Start.Checked = True
-                    Case FkDefinitions.genmPrdState.Finish
+                    Case FKDef.genmPrdState.Finish
                         radPrdState_Finish.Checked = True
                 End Select
 
-                PlannedDateLabel.Text = ToYMDFormat(.YOTEI_YMD, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD)
-                lblStartYmd.Text = ToYMDFormat(.START_YMD, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD)
-                lblEndYmd.Text = ToYMDFormat(.END_YMD, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD)
+                PlannedDateLabel.Text = ToYMDFormat(.YOTEI_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
+                lblStartYmd.Text = ToYMDFormat(.START_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
+                lblEndYmd.Text = ToYMDFormat(.END_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
                 lblSoukoCd.Text = .SOUKO_CD
                 lblSoukoRm.Text = .SOUKO_RM
                 LotNoLabel.Text = .Hd_LOT_NO
@@ -195,10 +195,10 @@ Partial Public Class ProductionHistoryForm
                 ' A memo of only whitespace counts as no memo.
                 If .MEMO.Trim() = "" Then
                     btnMemo.Text = "メモ 無"
-                    btnMemo.BackColor = ControlDefinitions.btnColorMemoOff
+                    btnMemo.BackColor = CtlDef.btnColorMemoOff
                 Else
                     btnMemo.Text = "メモ 有"
-                    btnMemo.BackColor = ControlDefinitions.btnColorMemoOn
+                    btnMemo.BackColor = CtlDef.btnColorMemoOn
                 End If
                 ' g_sMemo keeps the memo untouched, while the label gets a one-line form. It is
                 ' trimmed, and CR and LF are each replaced by a space, so a CRLF pair becomes two
@@ -224,16 +224,16 @@ Partial Public Class ProductionHistoryForm
                 ' deletion. None marks the current record, not a logged one. Any other value shows
                 ' "(不明)".
                 Select Case m_Rireki(m_nRirekiPos).LOG_FL
-                    Case FkDefinitions.genmLogKbn.Insert
+                    Case FKDef.genmLogKbn.Insert
                         .Text = "新規"
                         .ForeColor = Color.Green
-                    Case FkDefinitions.genmLogKbn.Update
+                    Case FKDef.genmLogKbn.Update
                         .Text = "修正後"
                         .ForeColor = Color.Blue
-                    Case FkDefinitions.genmLogKbn.Delete
+                    Case FKDef.genmLogKbn.Delete
                         .Text = "削除前"
                         .ForeColor = Color.Red
-                    Case FkDefinitions.genmLogKbn.None
+                    Case FKDef.genmLogKbn.None
                         .Text = "現在"
                         .ForeColor = Color.Black
                     Case Else

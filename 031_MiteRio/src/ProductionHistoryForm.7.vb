@@ -3,7 +3,7 @@ Option Strict On
 
 
 Partial Public Class ProductionHistoryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "宣言"
 
@@ -156,7 +156,7 @@ Partial Public Class ProductionHistoryForm
         Dim MEMO As String                  'メモ
         Dim JYU_NO As String                '受注№
         Dim JYU_LINE_NO As Integer          '受注行№
-        Dim PRD_STATE As FkDefinitions.genmPrdState '状態区分
+        Dim PRD_STATE As FKDef.genmPrdState '状態区分
         Dim YOTEI_YMD As String             '予定年月日
         Dim START_YMD As String             '開始年月日
         Dim END_YMD As String               '終了年月日
@@ -174,7 +174,7 @@ Partial Public Class ProductionHistoryForm
         Dim Hd_JUR As Decimal               'ヘッダー単位重量
         Dim Hd_TANKA_INSU As Decimal        'ヘッダー単価単位員数
         Dim Hd_TANKA_JUR As Decimal         'ヘッダー単価単位重量
-        Dim LOG_FL As FkDefinitions.genmLogKbn      '生産ログフラグ
+        Dim LOG_FL As FKDef.genmLogKbn      '生産ログフラグ
         Dim MNT_PG_ID As String             '最終更新プログラムＩＤ
         Dim MNT_PC_NM As String             '最終更新端末名
         Dim MNT_YMD As String               '最終更新年月日
@@ -277,7 +277,7 @@ Partial Public Class ProductionHistoryForm
         Dim iFunc_ErrSts As Integer = -255
 
         '隙間の色
-        Dim dgvPaintColor無地EntryablCell As Color = ControlDefinitions.unfucusBackColor
+        Dim dgvPaintColor無地EntryablCell As Color = CtlDef.unfucusBackColor
 
         ' These two colours fill the second and third rows of each detail block.
         Dim dgvPaintColor原価区分 As System.Drawing.Color = System.Drawing.Color.FromArgb(CType((192), System.Int32), CType((255), System.Int32), CType((255), System.Int32))
@@ -309,13 +309,13 @@ Partial Public Class ProductionHistoryForm
                         .Cells(ii, 4, ii, m_SpdInfo.ColCnt_Dsp - 1).BackColor = dgvPaintColor無地EntryablCell
                         .Cells(ii + 1, 4, ii + 1, m_SpdInfo.ColCnt_Dsp - 1).BackColor = dgvPaintColor原価区分
                         .Cells(ii + 2, 4, ii + 2, m_SpdInfo.ColCnt_Dsp - 1).BackColor = dgvPaintColor材料倉庫
-                        .Cells(ii + 3, 4, ii + 3, m_SpdInfo.ColCnt_Dsp - 1).BackColor = ControlDefinitions.unfucusBackColor
+                        .Cells(ii + 3, 4, ii + 3, m_SpdInfo.ColCnt_Dsp - 1).BackColor = CtlDef.unfucusBackColor
                     End With
 
                     ' The second and third rows of each block are visible only when their global
                     ' flags are True.
-                    spd1_Main.Rows(ii + 1).Visible = FkGlobals.gkinoPRD_INPUT_KOU_ROW
-                    spd1_Main.Rows(ii + 2).Visible = FkGlobals.gkinoPRD_INPUT_NYU_ROW
+                    spd1_Main.Rows(ii + 1).Visible = FK01.gkinoPRD_INPUT_KOU_ROW
+                    spd1_Main.Rows(ii + 2).Visible = FK01.gkinoPRD_INPUT_NYU_ROW
 
                     ' Continue from the new end, whatever number of rows AddNewRow appended.
                     ii = spd1_Main.RowCount

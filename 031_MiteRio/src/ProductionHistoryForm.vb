@@ -11,7 +11,7 @@ Imports System.Math
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class ProductionHistoryForm
-    Inherits MiteRio.CommonFormBase
+    Inherits MiteRio.FRM_COM01_001
 
     'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
     <System.Diagnostics.DebuggerNonUserCode()> _
@@ -92,9 +92,9 @@ Partial Public Class ProductionHistoryForm
     '------------------------------------------------------------------------------------------------------------------
     ' 呼出元画面ハンドル
     '品クラス
-    Private _productMaster As ProductMaster
+    Private _productMaster As CLS_M52_Hin
     '品情報
-    Private _product As ProductMaster.ProductInfo
+    Private _product As CLS_M52_Hin.gtypHin
 
     '------------------------------------------------------------------------------------------------------------------
     '------------------------------------------------------------------------------------------------------------------

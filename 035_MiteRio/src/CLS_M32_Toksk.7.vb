@@ -537,6 +537,12 @@ Partial Public Class CLS_M32_Toksk
         Public CNTER As Integer                   '更新カウンタ
         Public INPMAN_NM As String                '入力者名
         Public KousinSiji As MstDef.defKousin
+        Dim GOTANTOU As String                  '御担当
+        Dim HOSYO_SEIQ_FL As genmHosyoSeqFl     '保証金清算区分
+        Dim HOSYO_NISSU As Integer              '保証金有効期間
+        Dim TKA_SYURUI_RENT As genmTokskTkaSyurui    ' 単価種類(BH)新会計仕入単価区分
+        Dim TKA_KAKE_RATE_RENT As Integer            ' 単価掛け率(BH)新会計仕入移動平均掛率
+        Dim KENSYU_PRN_FL As genmKensyuPrnFl    '検収書発行区分
     End Structure
 
     Public Structure gtypTokskDef

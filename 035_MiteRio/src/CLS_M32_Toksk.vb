@@ -306,4 +306,84 @@ Partial Public Class CLS_M32_Toksk
     End Function
 #End Region
 
+    ' Merged from 072_MiteRio/src/CLS_M32_Toksk.4.vb: members that callers use and this copy lacks.
+    ' FncLockMyRec's "no counter check" value; 072's copy writes it as the default -1.
+    Private Const defLockCntrNew As Integer = -1
+    Public Function Update_M32_TOKSK_SimeKeizokuFl(ByVal PI_KaisyaCd As String, ByVal PI_SeqskCd As String,
+                                                   ByVal PI_Ymd As String, ByVal PI_MntYmd As String,
+                                                   ByRef PO_ErrMsg As String) As Integer
+        Dim strSQL As String
+        Dim com01Ret As Com01Def.Com01Err          '関数戻り値
+
+        ' Lock errors here also return -255, unlike the -115 of the other methods. Callers can
+        ' tell a lock from another failure only by PO_ErrMsg.
+        Update_M32_TOKSK_SimeKeizokuFl = -255
+
+        Try
+            PO_ErrMsg = ""
+
+            'SQL文の作成
+            ' 継続更新フラグ
+            strSQL = ""
+            ' The filter is the billing code, so every customer billed to PI_SeqskCd whose renewal
+            ' date is on or after PI_Ymd is flagged.
+            strSQL = strSQL & "UPDATE M32_TOKSK SET "
+            strSQL = strSQL & " KEIZOKU_GO_HENKO_FL = 1 "
+            strSQL = strSQL & "WHERE "
+            strSQL = strSQL & " SEQSK_CD = '" & Replace(PI_SeqskCd, "'", "''") & "' AND "
+            strSQL = strSQL & " KEIZOKU_YMD >= '" & Replace(PI_Ymd, "'", "''") & "' AND "
+            strSQL = strSQL & " KAISYA_CD = '" & Replace(PI_KaisyaCd, "'", "''") & "' "
+
+            ' The row count is not checked, so a billing code that matches no customer still
+            ' returns 0.
+            com01Ret = m_Com01.RunSql(strSQL, 0)
+            If com01Ret = Com01Def.Com01Err.LockErr Then
+                'ロックエラー
+                PO_ErrMsg = "他で処理中のため、更新処理(継続後更新フラグ)ができませんでした。" & vbCrLf & "(得意先マスタ　請求先コード[" & PI_SeqskCd & "])"
+                GoTo Update_M32_TOKSK_SimeKeizokuFl_EXT
+            ElseIf com01Ret <> Com01Def.Com01Err.Ok Then
+                'エラー
+                PO_ErrMsg = "得意先マスタの更新(継続後更新フラグ)に失敗しました。" & vbCrLf & "(得意先マスタ　請求先コード[" & PI_SeqskCd & "])"
+                GoTo Update_M32_TOKSK_SimeKeizokuFl_EXT
+            End If
+
+
+            'SQL文の作成
+            ' 締後更新フラグ
+            strSQL = ""
+            strSQL = strSQL & "UPDATE M32_TOKSK SET "
+            strSQL = strSQL & " SIME_GO_HENKO_FL = 1 "
+            strSQL = strSQL & "WHERE "
+            strSQL = strSQL & " SEQSK_CD = '" & Replace(PI_SeqskCd, "'", "''") & "' AND "
+            strSQL = strSQL & " SEIQ_SIM_YMD >= '" & Replace(PI_Ymd, "'", "''") & "' AND "
+            strSQL = strSQL & " KAISYA_CD = '" & Replace(PI_KaisyaCd, "'", "''") & "' "
+
+            ' The two updates run as separate statements with no transaction of their own. If this
+            ' second one fails, the renewal flag set above stays unless the caller rolls back.
+            com01Ret = m_Com01.RunSql(strSQL, 0)
+            If com01Ret = Com01Def.Com01Err.LockErr Then
+                'ロックエラー
+                PO_ErrMsg = "他で処理中のため、更新処理(締切後更新フラグ)ができませんでした。" & vbCrLf & "(得意先マスタ　請求先コード[" & PI_SeqskCd & "])"
+                GoTo Update_M32_TOKSK_SimeKeizokuFl_EXT
+            ElseIf com01Ret <> Com01Def.Com01Err.Ok Then
+                'エラー
+                PO_ErrMsg = "得意先マスタの更新(締切後更新フラグ)に失敗しました。" & vbCrLf & "(得意先マスタ　請求先コード[" & PI_SeqskCd & "])"
+                GoTo Update_M32_TOKSK_SimeKeizokuFl_EXT
+            End If
+
+
+            Update_M32_TOKSK_SimeKeizokuFl = 0
+
+        Catch Exp As Exception
+            Dim st As StackFrame = (New StackTrace()).GetFrame(0)
+
+            PO_ErrMsg = Exp.Message & vbCrLf & vbCrLf &
+                        st.GetMethod.ReflectedType.ToString & vbCrLf & st.GetMethod.Name
+            Exit Function
+        End Try
+
+Update_M32_TOKSK_SimeKeizokuFl_EXT:
+        Exit Function
+
+    End Function
 End Class

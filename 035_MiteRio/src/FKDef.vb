@@ -1135,6 +1135,15 @@ Public Module FKDef
         Hattyu          '2 = 発注
         Seisan          '3 = 生産
         Sonota = 9      '9 = その他
+        Hanbai = 0
+        Seibi = 41
+        Messon = 51
+        SystemUse = 61
+        Rent_Ikkatu = 101
+        Rent_HigimeIkkatu = 102
+        Rent_Higime = 111
+        Rent_TukigimeOnly = 121
+        Rent_TukigimeHiwariNew = 141
     End Enum
 
     Public Enum genmHinSyuSiyo
@@ -1169,6 +1178,7 @@ Public Module FKDef
         DenUti         '伝票単位・内税
         DenMeisaiSoto  '伝票明細単位・外税
         Nasi = 9
+        GyoSoto = 4
     End Enum
     ''' <summary>
     ''' The values are 0, 1 and -1, so each member's number equals the sign it names. Multiplying by
@@ -1331,6 +1341,7 @@ Public Module FKDef
         UriTka3
         UriTka4
         SaisyuUriTka
+        UriGenTka = 5
     End Enum
     Public Enum genmWariKbn
         Tanka
@@ -1766,4 +1777,123 @@ Public Module FKDef
     End Enum
 
 #End Region
+    ' Merged from 072_MiteRio/src/FKDef.vb: members that callers use and this copy lacks.
+    Public Structure typSaiban
+        ''' <summary>
+        ''' typSaiban is a Structure, so assigning it or passing it ByVal copies all five fields.
+        ''' Changes made through the copy do not reach the original.
+        ''' </summary>
+        Dim DATA_NO As Integer
+        ''' <summary>
+        ''' A new or default typSaiban has SAIBANHOU = 0, and no genmSaibanHou member has that value
+        ''' because the members start at 1. Set it before reading it as a numbering method.
+        ''' </summary>
+        Dim SAIBANHOU As genmSaibanHou
+        Dim DEN_NO As Integer
+        Dim MIN_NO As Integer
+        Dim MAX_NO As Integer
+    End Structure
+    Public Enum genmHaihenFl
+        UriHaitatu = 0
+        UriHenkyaku = 1
+        SirHaitatu = 2
+        SirHenkyaku = 3
+    End Enum
+    Public Enum genmHinSyuUtiwakeFl
+        Rental = 0
+        Kihon = 1
+        Untin = 2
+        Nenryo = 3
+        Hanbai = 4
+        Seibi = 5
+        Sonota = 6
+    End Enum
+    Public Enum genmFindHenSumiFl
+        All = -1
+        ZanAri = 0
+        Sumi = 1
+    End Enum
+    Public Enum genmFindKensyuSumiFl
+        All = -1
+        Mi = 0
+        Sumi = 1
+    End Enum
+    Public Enum genmFindTapinFl
+        All = -1
+        NotNeed = 0
+        Need = 1
+    End Enum
+    Public Enum genmFindZaikoYouhi
+        All = -1
+        NotNeed = 0
+        Need = 1
+    End Enum
+    Public Enum genmSeibiFl
+        Normal = 0
+        Seibi = 1
+        Syanai1 = 2
+        Syanai2 = 3
+        Syanai3 = 4
+        Messon = 101
+        Unchin = 102
+        Hanbai = 103
+    End Enum
+    Public Enum genmHosyoSeqFl
+        Syu = 0
+        Nyu = 1
+        inValid = 2
+    End Enum
+    Public Enum genmIdleValidKbn
+        Valid = 0
+        InValid = 1
+    End Enum
+    Public Enum genmExistFl
+        NotExist = 0
+        Exist = 1
+    End Enum
+    Public Enum genmGyoSyuFl
+        NrmLine = 0
+        KihonLine = 1
+    End Enum
+    Public Enum genmHikSyubetu
+        Jisya = 0
+        Tasya = 1
+        ''' <summary>
+        ''' All is 9 here, while the genmFind enums use -1 for All.
+        ''' </summary>
+        All = 9
+    End Enum
+    Public Enum genmHikitoriPrnFl
+        Nasi = 0
+        Common = 1
+    End Enum
+    Public Enum genmJisyaTasyaFl
+        Jisya = 0
+        Tasya = 1
+    End Enum
+    Public Enum genmKensyuPrnFl
+        Nasi = 0
+        Common = 1
+    End Enum
+    Public Enum genmKensyuSumiFl
+        Mi = 0
+        Sumi = 1
+    End Enum
+    Public Enum genmNhnSeqPrnFl
+        Nasi = 0
+        Common = 1
+    End Enum
+    Public Enum genmSimeYmdFl
+        Uri = 0
+        Sitei = 1
+    End Enum
+    Public Enum genmYaku
+        None = 0
+        OtherJigyoOK = 1
+    End Enum
+    Public Enum genmKouseiHinFl
+        Ippan = 0
+        KouseiHin = 1
+        SetHin = 2
+    End Enum
 End Module

@@ -589,7 +589,7 @@ Public Class FRM_FK02_002
             ' Only Cmp and Inv let the load go on. Any other result sets the message and leaves
             ' through Exit Sub, which still runs the Finally block that shows it. The grid then
             ' has no rows, so Load hides OK.
-            If (lngRec <> Com01Def.Com01Err.Cmp) And (lngRec <> Com01Def.Com01Err.Inv) Then
+            If (lngRec <> Com01Def.Com01Err.Ok) And (lngRec <> Com01Def.Com01Err.Inv) Then
                 strErrMsg = "担当者マスタの読み込みに失敗しました。"
                 Exit Sub
             End If
@@ -664,7 +664,7 @@ Public Class FRM_FK02_002
         Try
             '検索
             lngRec = FK01.gcnnMain.ExecuteAdapter(gstrFK02_Sql & " ORDER BY BUKA_CD ", m_ds, "")
-            If (lngRec <> Com01Def.Com01Err.Cmp) And (lngRec <> Com01Def.Com01Err.Inv) Then
+            If (lngRec <> Com01Def.Com01Err.Ok) And (lngRec <> Com01Def.Com01Err.Inv) Then
                 strErrMsg = "部課マスタの読み込みに失敗しました。"
                 Exit Sub
             End If
@@ -722,7 +722,7 @@ Public Class FRM_FK02_002
         Try
             '検索
             lngRec = FK01.gcnnMain.ExecuteAdapter(gstrFK02_Sql & " ORDER BY JIGYOU_CD ", m_ds, "")
-            If (lngRec <> Com01Def.Com01Err.Cmp) And (lngRec <> Com01Def.Com01Err.Inv) Then
+            If (lngRec <> Com01Def.Com01Err.Ok) And (lngRec <> Com01Def.Com01Err.Inv) Then
                 strErrMsg = "事業所マスタの読み込みに失敗しました。"
                 Exit Sub
             End If
@@ -781,7 +781,7 @@ Public Class FRM_FK02_002
         Try
             '検索
             lngRec = FK01.gcnnMain.ExecuteAdapter(gstrFK02_Sql & " ORDER BY SO.SOUKO_CD ", m_ds, "")
-            If (lngRec <> Com01Def.Com01Err.Cmp) And (lngRec <> Com01Def.Com01Err.Inv) Then
+            If (lngRec <> Com01Def.Com01Err.Ok) And (lngRec <> Com01Def.Com01Err.Inv) Then
                 strErrMsg = "倉庫マスタの読み込みに失敗しました。"
                 Exit Sub
             End If
@@ -840,7 +840,7 @@ Public Class FRM_FK02_002
         Try
             '検索
             lngRec = FK01.gcnnMain.ExecuteAdapter(gstrFK02_Sql & " ORDER BY TIKU_CD ", m_ds, "")
-            If (lngRec <> Com01Def.Com01Err.Cmp) And (lngRec <> Com01Def.Com01Err.Inv) Then
+            If (lngRec <> Com01Def.Com01Err.Ok) And (lngRec <> Com01Def.Com01Err.Inv) Then
                 strErrMsg = "地区マスタの読み込みに失敗しました。"
                 Exit Sub
             End If
@@ -898,7 +898,7 @@ Public Class FRM_FK02_002
         Try
             '検索
             lngRec = FK01.gcnnMain.ExecuteAdapter(gstrFK02_Sql & " ORDER BY KAKOUSYU_CD ", m_ds, "")
-            If (lngRec <> Com01Def.Com01Err.Cmp) And (lngRec <> Com01Def.Com01Err.Inv) Then
+            If (lngRec <> Com01Def.Com01Err.Ok) And (lngRec <> Com01Def.Com01Err.Inv) Then
                 strErrMsg = "加工種別マスタの読み込みに失敗しました。"
                 Exit Sub
             End If
@@ -954,7 +954,7 @@ Public Class FRM_FK02_002
         Try
             '検索
             lngRec = FK01.gcnnMain.ExecuteAdapter(gstrFK02_Sql & " ORDER BY TOKSK_BNR_CD ", m_ds, "")
-            If (lngRec <> Com01Def.Com01Err.Cmp) And (lngRec <> Com01Def.Com01Err.Inv) Then
+            If (lngRec <> Com01Def.Com01Err.Ok) And (lngRec <> Com01Def.Com01Err.Inv) Then
                 strErrMsg = "得意先分類マスタの読み込みに失敗しました。"
                 Exit Sub
             End If
@@ -1011,7 +1011,7 @@ Public Class FRM_FK02_002
         Try
             '検索
             lngRec = FK01.gcnnMain.ExecuteAdapter(gstrFK02_Sql & " ORDER BY SIRSK_BNR_CD ", m_ds, "")
-            If (lngRec <> Com01Def.Com01Err.Cmp) And (lngRec <> Com01Def.Com01Err.Inv) Then
+            If (lngRec <> Com01Def.Com01Err.Ok) And (lngRec <> Com01Def.Com01Err.Inv) Then
                 strErrMsg = "仕入先分類マスタの読み込みに失敗しました。"
                 Exit Sub
             End If
@@ -1069,7 +1069,7 @@ Public Class FRM_FK02_002
         Try
             '検索
             lngRec = FK01.gcnnMain.ExecuteAdapter(gstrFK02_Sql & " ORDER BY HIN_BNR_CD ", m_ds, "")
-            If (lngRec <> Com01Def.Com01Err.Cmp) And (lngRec <> Com01Def.Com01Err.Inv) Then
+            If (lngRec <> Com01Def.Com01Err.Ok) And (lngRec <> Com01Def.Com01Err.Inv) Then
                 strErrMsg = "商品分類マスタの読み込みに失敗しました。"
                 Exit Sub
             End If
@@ -1133,7 +1133,7 @@ Public Class FRM_FK02_002
         Try
             '検索
             lngRec = FK01.gcnnMain.ExecuteAdapter(gstrFK02_Sql & " ORDER BY SOUKO_BNR_CD ", m_ds, "")
-            If (lngRec <> Com01Def.Com01Err.Cmp) And (lngRec <> Com01Def.Com01Err.Inv) Then
+            If (lngRec <> Com01Def.Com01Err.Ok) And (lngRec <> Com01Def.Com01Err.Inv) Then
                 strErrMsg = "倉庫分類マスタの読み込みに失敗しました。"
                 Exit Sub
             End If
@@ -1191,7 +1191,7 @@ Public Class FRM_FK02_002
         Try
             '検索
             lngRec = FK01.gcnnMain.ExecuteAdapter(gstrFK02_Sql & " ORDER BY KAISYU_CD ", m_ds, "")
-            If (lngRec <> Com01Def.Com01Err.Cmp) And (lngRec <> Com01Def.Com01Err.Inv) Then
+            If (lngRec <> Com01Def.Com01Err.Ok) And (lngRec <> Com01Def.Com01Err.Inv) Then
                 strErrMsg = "回収方法マスタの読み込みに失敗しました。"
                 Exit Sub
             End If
@@ -1248,7 +1248,7 @@ Public Class FRM_FK02_002
         Try
             '検索
             lngRec = FK01.gcnnMain.ExecuteAdapter(gstrFK02_Sql & " ORDER BY MITTEKI_CD ", m_ds, "")
-            If (lngRec <> Com01Def.Com01Err.Cmp) And (lngRec <> Com01Def.Com01Err.Inv) Then
+            If (lngRec <> Com01Def.Com01Err.Ok) And (lngRec <> Com01Def.Com01Err.Inv) Then
                 strErrMsg = "見積摘要マスタの読み込みに失敗しました。"
                 Exit Sub
             End If
@@ -1306,7 +1306,7 @@ Public Class FRM_FK02_002
         Try
             '検索
             lngRec = FK01.gcnnMain.ExecuteAdapter(gstrFK02_Sql & " ORDER BY KOUSYU_CD ", m_ds, "")
-            If (lngRec <> Com01Def.Com01Err.Cmp) And (lngRec <> Com01Def.Com01Err.Inv) Then
+            If (lngRec <> Com01Def.Com01Err.Ok) And (lngRec <> Com01Def.Com01Err.Inv) Then
                 strErrMsg = "鋼種マスタの読み込みに失敗しました。"
                 Exit Sub
             End If
@@ -1363,7 +1363,7 @@ Public Class FRM_FK02_002
         Try
             '検索
             lngRec = FK01.gcnnMain.ExecuteAdapter(gstrFK02_Sql & " ORDER BY KEIJOU_CD ", m_ds, "")
-            If (lngRec <> Com01Def.Com01Err.Cmp) And (lngRec <> Com01Def.Com01Err.Inv) Then
+            If (lngRec <> Com01Def.Com01Err.Ok) And (lngRec <> Com01Def.Com01Err.Inv) Then
                 strErrMsg = "形状マスタの読み込みに失敗しました。"
                 Exit Sub
             End If
@@ -1419,7 +1419,7 @@ Public Class FRM_FK02_002
         Try
             '検索
             lngRec = FK01.gcnnMain.ExecuteAdapter(gstrFK02_Sql & " ORDER BY TOKSK_RANK_CD ", m_ds, "")
-            If (lngRec <> Com01Def.Com01Err.Cmp) And (lngRec <> Com01Def.Com01Err.Inv) Then
+            If (lngRec <> Com01Def.Com01Err.Ok) And (lngRec <> Com01Def.Com01Err.Inv) Then
                 strErrMsg = "得意先ランクマスタの読み込みに失敗しました。"
                 Exit Sub
             End If
@@ -1478,7 +1478,7 @@ Public Class FRM_FK02_002
         Try
             '検索
             lngRec = FK01.gcnnMain.ExecuteAdapter(gstrFK02_Sql & " ORDER BY HYOMEN_CD ", m_ds, "")
-            If (lngRec <> Com01Def.Com01Err.Cmp) And (lngRec <> Com01Def.Com01Err.Inv) Then
+            If (lngRec <> Com01Def.Com01Err.Ok) And (lngRec <> Com01Def.Com01Err.Inv) Then
                 strErrMsg = "表面処理マスタの読み込みに失敗しました。"
                 Exit Sub
             End If

@@ -1000,7 +1000,7 @@ Module CutDetailReport
         Dim _RetFunc As Integer = -255
         Dim _ret As Integer
         Dim _sq As New System.Text.StringBuilder
-        Dim _msg As CommonDefinitions.Com01Err
+        Dim _msg As Com01Def.Com01Err
         Dim _ds As DataSet = Nothing
         Dim _key As New List(Of String)
         Dim _lbl As New List(Of String)
@@ -1297,7 +1297,7 @@ Module CutDetailReport
                 ' When the UPDATE succeeds without touching exactly one row, the key is inserted
                 ' instead. The INSERT sets no TAN_CD, so later UPDATEs find the row only if that
                 ' column defaults to ''.
-                If _msg = CommonDefinitions.Com01Err.Ok And Not _intRow = 1 Then
+                If _msg = Com01Def.Com01Err.Ok And Not _intRow = 1 Then
                     _sq.Length = 0
                     _sq.AppendLine("INSERT INTO C15_UNYO ")
                     _sq.AppendLine("(")

@@ -379,7 +379,7 @@ RETRY_READ_NSKINP_HWND:
 
         Dim strSql As String
         Dim DS As DataSet = Nothing
-        Dim RET As CommonDefinitions.Com01Err
+        Dim RET As Com01Def.Com01Err
 
         ' The result stays -255 unless the query finishes. Callers treat anything other than 0 or
         ' 15 as failure, and the message has already been shown here.
@@ -418,7 +418,7 @@ RETRY_READ_NSKINP_HWND:
 
             ' This test comes after the negative test, so Com01Err.Inv yields 15 only when its
             ' value is not negative.
-            If RET = CommonDefinitions.Com01Err.Inv Then
+            If RET = Com01Def.Com01Err.Inv Then
                 ReadPgHandle = 15
                 Exit Function
             End If

@@ -148,7 +148,7 @@ Public Module OrderLookup
 		'* 変数
 		'********************
 		Dim intRtn As Integer = -255
-		Dim typCom01Err As CommonDefinitions.Com01Err
+		Dim typCom01Err As Com01Def.Com01Err
 		Dim strSQL As String
 		Dim dtsMain As DataSet = Nothing
 		Dim dtrMain As DataRow
@@ -173,8 +173,8 @@ Public Module OrderLookup
 			' Callers must check the return code, not only the message.
 			typCom01Err = gcnnMain.ExecuteAdapter(strSQL, dtsMain, "")
 
-			If typCom01Err <> CommonDefinitions.Com01Err.OK Then
-				If (typCom01Err = CommonDefinitions.Com01Err.Inv) Then
+			If typCom01Err <> Com01Def.Com01Err.OK Then
+				If (typCom01Err = Com01Def.Com01Err.Inv) Then
 					intRtn = 15
 				Else
 					PO_ErrMsg = "受注データ、受注履歴データの読み込みに失敗しました。"
@@ -233,7 +233,7 @@ Public Module OrderLookup
 		'* 変数
 		'********************
 		Dim intRtn As Integer = -255
-		Dim typCom01Err As CommonDefinitions.Com01Err
+		Dim typCom01Err As Com01Def.Com01Err
 		Dim strSQL As String
 		Dim dtsMain As DataSet = Nothing
 		' OrderRecord is a Structure, so Add stores a copy. Reusing one variable for every row is
@@ -270,8 +270,8 @@ Public Module OrderLookup
 			' with a message.
 			typCom01Err = gcnnMain.ExecuteAdapter(strSQL, dtsMain, "")
 
-			If typCom01Err <> CommonDefinitions.Com01Err.OK Then
-				If (typCom01Err = CommonDefinitions.Com01Err.Inv) Then
+			If typCom01Err <> Com01Def.Com01Err.OK Then
+				If (typCom01Err = Com01Def.Com01Err.Inv) Then
 					intRtn = 15
 				Else
 					PO_ErrMsg = "受注データ、受注履歴データの読み込みに失敗しました。"
@@ -647,8 +647,8 @@ Public Module OrderLookup
 		Public SEQSK_CD As String         '請求先コード
 		Public TOKSK_CD As String         '得意先コード
 		Public GOTANTOU As String         '御担当
-		Public GENKAKE_FL As Definitions.genmGenKakeFl         '現金掛区分
-		Public TAX_PROC_FL As Definitions.genmTaxProcFl         '税込区分
+		Public GENKAKE_FL As FKDef.genmGenKakeFl         '現金掛区分
+		Public TAX_PROC_FL As FKDef.genmTaxProcFl         '税込区分
 		Public TAN_CD As String         '担当者コード
 		Public BUKA_CD As String         '部課コード
 		Public JIGYOU_CD As String         '事業所コード
@@ -672,7 +672,7 @@ Public Module OrderLookup
 		Public CHG_YMD As String         '作成更新日
 		Public INPMAN As String         '入力者
 		Public CNTER As Integer        'カウンタ
-		Public LOG_FL As Definitions.genmLogKbn        'ログ区分
+		Public LOG_FL As FKDef.genmLogKbn        'ログ区分
 
 		Public TIKU_NM As String         '地区名
 		Public TOKSK_NM1 As String         '得意先名１
@@ -693,8 +693,8 @@ Public Module OrderLookup
 			SEQSK_CD = ""
 			TOKSK_CD = ""
 			GOTANTOU = ""
-            GENKAKE_FL = Definitions.genmGenKakeFl.Kake
-			TAX_PROC_FL = Definitions.genmTaxProcFl.SeiqSoto
+            GENKAKE_FL = FKDef.genmGenKakeFl.Kake
+			TAX_PROC_FL = FKDef.genmTaxProcFl.SeiqSoto
 			TAN_CD = ""
 			BUKA_CD = ""
 			JIGYOU_CD = ""

@@ -131,35 +131,35 @@ Partial Public Class OrderSearchForm
             SetNrmCtlProperty()
 
             'ショートカットキー設定
-            If SetShortcutsAll(PO_ErrMsg) <> AppGlobals.RTN_OK Then
+            If SetShortcutsAll(PO_ErrMsg) <> FK01.RTN_OK Then
                 Return -255
             End If
 
             '事業区分コンボ設定
-            If ComboHelper.FK04_SetCombo_Jigyou(True, PO_ErrMsg, cboJigyou) < AppGlobals.RTN_OK Then
+            If FK04.FK04_SetCombo_Jigyou(True, PO_ErrMsg, cboJigyou) < FK01.RTN_OK Then
                 Return -255
             End If
 
             '品種分類コンボ設定
             '品種分類バナーラベル設定
-            lblHinBnr1_Title.Text = AppGlobals.gstrHIN_BNR1.Trim
-            lblHinBnr2_Title.Text = AppGlobals.gstrHIN_BNR2.Trim
-            lblHinBnr3_Title.Text = AppGlobals.gstrHIN_BNR3.Trim
-            lblHinBnr4_Title.Text = AppGlobals.gstrHIN_BNR4.Trim
-            lblHinBnr5_Title.Text = AppGlobals.gstrHIN_BNR5.Trim
+            lblHinBnr1_Title.Text = FK01.gstrHIN_BNR1.Trim
+            lblHinBnr2_Title.Text = FK01.gstrHIN_BNR2.Trim
+            lblHinBnr3_Title.Text = FK01.gstrHIN_BNR3.Trim
+            lblHinBnr4_Title.Text = FK01.gstrHIN_BNR4.Trim
+            lblHinBnr5_Title.Text = FK01.gstrHIN_BNR5.Trim
             ' The titles are trimmed, so padded banner names do not shift the labels.
-            lblHinBnr6_Title.Text = AppGlobals.gstrHIN_BNR6.Trim
+            lblHinBnr6_Title.Text = FK01.gstrHIN_BNR6.Trim
 
             '品種分類コンボ設定（使用可能な分類のみ）
-            If ComboHelper.FK04_SetCombo_HinSyu(True, "4", PO_ErrMsg, cboHinSyu) < AppGlobals.RTN_OK Then
+            If FK04.FK04_SetCombo_HinSyu(True, "4", PO_ErrMsg, cboHinSyu) < FK01.RTN_OK Then
                 Return -255
             End If
 
             ' The server time must begin with year and month in slash form, so that the first 7
             ' characters plus "/01" parse as the first day of the current month.
-            Dim dtmLast As DateTime = DateHelper.Com06_ToDate(AppGlobals.gcnnMain.GetSvrTime(False).Substring(0, 7) + "/01", DateHelper.DATESTR_TYPE.SLASH_YMD)
+            Dim dtmLast As DateTime = Com06.Com06_ToDate(FK01.gcnnMain.GetSvrTime(False).Substring(0, 7) + "/01", Com06.DATESTR_TYPE.SLASH_YMD)
             '※ 今月1日からサイドプロパティ分に進める
-            dtmLast = dtmLast.AddMonths(AppGlobals.gunyDEN_SEARCH_DEFAULT_YMD)
+            dtmLast = dtmLast.AddMonths(FK01.gunyDEN_SEARCH_DEFAULT_YMD)
 
             '検索期間デフォルト設定
             Me.m_sSearchYmd_1_Def = dtmLast.ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo)
@@ -168,7 +168,7 @@ Partial Public Class OrderSearchForm
             '絞込１初期化
             InitJoken()
 
-            If DispSetting_By_DenpyoKinou(PO_ErrMsg) <> AppGlobals.RTN_OK Then
+            If DispSetting_By_DenpyoKinou(PO_ErrMsg) <> FK01.RTN_OK Then
                 Return -255
             End If
 
@@ -215,7 +215,7 @@ Partial Public Class OrderSearchForm
             '下部メッセージ表示ラベル初期化
             lblSrsrchTop.Text = ""
 
-            MyInitialize = AppGlobals.RTN_OK
+            MyInitialize = FK01.RTN_OK
         Catch ex As Exception
             Dim st As System.Diagnostics.StackFrame = (New System.Diagnostics.StackTrace()).GetFrame(0)
             PO_ErrMsg = ex.Message + vbNewLine + vbNewLine +
@@ -241,7 +241,7 @@ Partial Public Class OrderSearchForm
             RestoreColWidth()
 
             '絞込2Paneleのサイズ調整
-            If ShrinkJoken2Panel(psMsg) <> AppGlobals.RTN_OK Then
+            If ShrinkJoken2Panel(psMsg) <> FK01.RTN_OK Then
                 MessageBox.Show(psMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
 
@@ -250,7 +250,7 @@ Partial Public Class OrderSearchForm
             DispJoken2(m_IsDispJoken2)
 
             'Windows状態の設定
-            If IniFileHelper.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, m_sIniSectionNm, "WindowState", psData) = AppGlobals.RTN_OK AndAlso IsNumeric(psData) = True Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, "WindowState", psData) = FK01.RTN_OK AndAlso IsNumeric(psData) = True Then
                 ' A window saved as minimized is not restored minimized. It is placed at the top
                 ' right instead, so it cannot reopen invisible.
                 Select Case CType(psData, FormWindowState)
@@ -262,16 +262,16 @@ Partial Public Class OrderSearchForm
                     Case Else
                         ' The position is applied only in the normal state. Each value is read
                         ' separately, so a missing or non-numeric entry keeps the designer value.
-                        If IniFileHelper.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenLeft", psData) = AppGlobals.RTN_OK AndAlso IsNumeric(psData) = True Then
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenLeft", psData) = FK01.RTN_OK AndAlso IsNumeric(psData) = True Then
                             Me.Left = CType(psData, Integer)
                         End If
-                        If IniFileHelper.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenTop", psData) = AppGlobals.RTN_OK AndAlso IsNumeric(psData) = True Then
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenTop", psData) = FK01.RTN_OK AndAlso IsNumeric(psData) = True Then
                             Me.Top = CType(psData, Integer)
                         End If
-                        If IniFileHelper.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenWidth", psData) = AppGlobals.RTN_OK AndAlso IsNumeric(psData) = True Then
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenWidth", psData) = FK01.RTN_OK AndAlso IsNumeric(psData) = True Then
                             Me.Width = CType(psData, Integer)
                         End If
-                        If IniFileHelper.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenHeight", psData) = AppGlobals.RTN_OK AndAlso IsNumeric(psData) = True Then
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenHeight", psData) = FK01.RTN_OK AndAlso IsNumeric(psData) = True Then
                             Me.Height = CType(psData, Integer)
                         End If
                 End Select
@@ -441,11 +441,11 @@ Partial Public Class OrderSearchForm
                 ' The state is stored as its integer value because Load reads it back with
                 ' IsNumeric and a cast. When maximized, the saved bounds are the maximized ones,
                 ' and Load ignores them.
-                IniFileHelper.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.m_sIniSectionNm, "WindowState", CStr(CInt(Me.WindowState))) 'Windows状態の保存
-                IniFileHelper.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.m_sIniSectionNm, "GamenLeft", CStr(Me.Left))
-                IniFileHelper.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.m_sIniSectionNm, "GamenTop", CStr(Me.Top))
-                IniFileHelper.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.m_sIniSectionNm, "GamenWidth", CStr(Me.Width))
-                IniFileHelper.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.m_sIniSectionNm, "GamenHeight", CStr(Me.Height))
+                Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.m_sIniSectionNm, "WindowState", CStr(CInt(Me.WindowState))) 'Windows状態の保存
+                Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.m_sIniSectionNm, "GamenLeft", CStr(Me.Left))
+                Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.m_sIniSectionNm, "GamenTop", CStr(Me.Top))
+                Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.m_sIniSectionNm, "GamenWidth", CStr(Me.Width))
+                Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.m_sIniSectionNm, "GamenHeight", CStr(Me.Height))
             End If
 
         Catch ex As Exception

@@ -181,7 +181,7 @@ Partial Public Class OrderSearchForm
                     If .Visible Then
                         ' A return of 0 means a value was read. Any other return keeps the current
                         ' width.
-                        If (IniFileHelper.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, m_sIniSectionNm, "ColWidth_" & CType(i, colIdx).ToString, strDataWk) = 0) Then
+                        If (Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, "ColWidth_" & CType(i, colIdx).ToString, strDataWk) = 0) Then
                             If IsNumeric(strDataWk) Then
                                 ' A saved width from 0 to 4 is ignored, so the column keeps its
                                 ' current width instead of being restored almost closed.
@@ -212,7 +212,7 @@ Partial Public Class OrderSearchForm
         For i = 0 To 13
             ' Widths are written for all 14 columns, hidden ones included. There is no Try here,
             ' so a write failure reaches the caller.
-            IniFileHelper.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, m_sIniSectionNm, "ColWidth_" & CType(i, colIdx).ToString, spd1_Main.Columns(i).Width)
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, "ColWidth_" & CType(i, colIdx).ToString, spd1_Main.Columns(i).Width)
         Next
     End Sub
 

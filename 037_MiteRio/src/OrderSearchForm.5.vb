@@ -63,7 +63,7 @@ Partial Public Class OrderSearchForm
                 ' Padding to nine characters with leading spaces makes string comparison follow
                 ' numeric order for digit-only input. For example, "123" becomes six spaces plus
                 ' "123", which sorts below "1000" padded the same way.
-                strSQL.AppendLine(" JH.MIT_NO >= '" + DateHelper.Com06_ForSql(txtMitNo_Fr.Text.Trim.PadLeft(9), False) + "' AND ")
+                strSQL.AppendLine(" JH.MIT_NO >= '" + Com06.Com06_ForSql(txtMitNo_Fr.Text.Trim.PadLeft(9), False) + "' AND ")
             End If
             '見積No（TO）
             If txtMitNo_To.Text <> "" Then
@@ -71,16 +71,16 @@ Partial Public Class OrderSearchForm
                 ' match headers with no number. This line keeps them out. The FROM bound needs no
                 ' such guard because a blank never passes >=.
                 strSQL.AppendLine(" LTRIM(JH.MIT_NO) <> '' AND ")
-                strSQL.AppendLine(" JH.MIT_NO <= '" + DateHelper.Com06_ForSql(txtMitNo_To.Text.Trim.PadLeft(9), False) + "' AND ")
+                strSQL.AppendLine(" JH.MIT_NO <= '" + Com06.Com06_ForSql(txtMitNo_To.Text.Trim.PadLeft(9), False) + "' AND ")
             End If
             '受注No（FROM）
             If txtJyuNo_Fr.Text <> "" Then
-                strSQL.AppendLine(" JH.JYU_NO >= '" + DateHelper.Com06_ForSql(txtJyuNo_Fr.Text.Trim.PadLeft(9), False) + "' AND ")
+                strSQL.AppendLine(" JH.JYU_NO >= '" + Com06.Com06_ForSql(txtJyuNo_Fr.Text.Trim.PadLeft(9), False) + "' AND ")
             End If
             '受注No（TO）
             If txtJyuNo_To.Text <> "" Then
                 strSQL.AppendLine(" LTRIM(JH.JYU_NO) <> '' AND ")
-                strSQL.AppendLine(" JH.JYU_NO <= '" + DateHelper.Com06_ForSql(txtJyuNo_To.Text.Trim.PadLeft(9), False) + "' AND ")
+                strSQL.AppendLine(" JH.JYU_NO <= '" + Com06.Com06_ForSql(txtJyuNo_To.Text.Trim.PadLeft(9), False) + "' AND ")
             End If
             '出荷フラグ
             Select Case True
@@ -102,7 +102,7 @@ Partial Public Class OrderSearchForm
                 strSQL.AppendLine(" JH.DEN_YMD <= '" + txtJyuYmd_To.Text.Replace("'", "''") + "' AND ")
             End If
             '納期年月日
-            If AppGlobals.gkinoJYU_USE_NOUKIMEISAI Then
+            If FK01.gkinoJYU_USE_NOUKIMEISAI Then
                 '納期年月日（FROM）
                 If Trim(txtNoukiYmd_Fr.Text) <> "" Then
                     strSQL.AppendLine(" JB.NOUKI_YMD >= '" + txtNoukiYmd_Fr.Text.Replace("'", "''") + "' AND ")
@@ -148,11 +148,11 @@ Partial Public Class OrderSearchForm
             If Trim(txtTekiNm_Like.Text) <> "" Then
                 ' LOWER on both sides makes the match case-insensitive. The N prefix keeps the
                 ' pattern a Unicode literal.
-                strSQL.AppendLine(" (LOWER(JH.TEKI_NM1) LIKE LOWER(N'%" + DateHelper.Com06_ForSql(Trim(txtTekiNm_Like.Text), False) + "%')  OR LOWER(JH.TEKI_NM2) LIKE LOWER(N'%" + DateHelper.Com06_ForSql(Trim(txtTekiNm_Like.Text), False) + "%')) AND ")   '20150818
+                strSQL.AppendLine(" (LOWER(JH.TEKI_NM1) LIKE LOWER(N'%" + Com06.Com06_ForSql(Trim(txtTekiNm_Like.Text), False) + "%')  OR LOWER(JH.TEKI_NM2) LIKE LOWER(N'%" + Com06.Com06_ForSql(Trim(txtTekiNm_Like.Text), False) + "%')) AND ")   '20150818
             End If
             '得意先先方伝票No
             If Trim(txtTokskTno.Text) <> "" Then
-                strSQL.AppendLine(" LOWER(JH.TOKSK_TNO) = LOWER(N'" & DateHelper.Com06_ForSql(Trim(txtTokskTno.Text), False) & "') AND ")
+                strSQL.AppendLine(" LOWER(JH.TOKSK_TNO) = LOWER(N'" & Com06.Com06_ForSql(Trim(txtTokskTno.Text), False) & "') AND ")
             End If
             '品番コード
             If Trim(txtHinCd.Text) <> "" Then
@@ -188,7 +188,7 @@ Partial Public Class OrderSearchForm
             End If
             '件名(LIKE)
             If Trim(txtKenmei_Like.Text) <> "" Then
-                strSQL.AppendLine(" (LOWER(JH.KENMEI) LIKE LOWER(N'%" + DateHelper.Com06_ForSql(Trim(txtKenmei_Like.Text), False) + "%')) AND ")
+                strSQL.AppendLine(" (LOWER(JH.KENMEI) LIKE LOWER(N'%" + Com06.Com06_ForSql(Trim(txtKenmei_Like.Text), False) + "%')) AND ")
             End If
             '品名(LIKE) AND ※複数AND検索
             If Trim(txtHinNm_Like.Text) <> "" Then
@@ -200,7 +200,7 @@ Partial Public Class OrderSearchForm
                         ' Each word adds its own condition joined by AND, so every word must
                         ' appear in HIN_NM1 or KIKAKU. For example, "ab cd" adds two conditions.
                         ' The Japanese_CI_AI collation makes the match ignore case and accents.
-                        strSQL.AppendLine(" ((LOWER(JB.HIN_NM1) LIKE LOWER(N'%" + DateHelper.Com06_ForSql(Trim(itmHinNmLike), False) + "%') COLLATE Japanese_CI_AI )  OR (LOWER(JB.KIKAKU) LIKE LOWER(N'%" + DateHelper.Com06_ForSql(Trim(itmHinNmLike), False) + "%') COLLATE Japanese_CI_AI )) AND ")
+                        strSQL.AppendLine(" ((LOWER(JB.HIN_NM1) LIKE LOWER(N'%" + Com06.Com06_ForSql(Trim(itmHinNmLike), False) + "%') COLLATE Japanese_CI_AI )  OR (LOWER(JB.KIKAKU) LIKE LOWER(N'%" + Com06.Com06_ForSql(Trim(itmHinNmLike), False) + "%') COLLATE Japanese_CI_AI )) AND ")
                     End If
                 Next
                 JOIN_JB_Flg = True
@@ -212,7 +212,7 @@ Partial Public Class OrderSearchForm
             End If
             '備考(LIKE)
             If Trim(txtBikou_Like.Text) <> "" Then
-                strSQL.AppendLine(" (LOWER(JB.BIKOU) LIKE LOWER(N'%" + DateHelper.Com06_ForSql(Trim(txtBikou_Like.Text), False) + "%')) AND ")
+                strSQL.AppendLine(" (LOWER(JB.BIKOU) LIKE LOWER(N'%" + Com06.Com06_ForSql(Trim(txtBikou_Like.Text), False) + "%')) AND ")
                 JOIN_JB_Flg = True
             End If
             '2013.09.04 add---------------------------------------------------------------------------------------------------
@@ -287,7 +287,7 @@ Partial Public Class OrderSearchForm
             '-------------------------------------
 
             '会社
-            strSQL.AppendLine(" JH.KAISYA_CD = '" + AppGlobals.gstrKaiCd + "' ")
+            strSQL.AppendLine(" JH.KAISYA_CD = '" + FK01.gstrKaiCd + "' ")
 
             ' The live and log queries build their conditions separately, so a filter added to one
             ' must be added to the other with the JH/JB or JHL/JBL alias. Every fragment ends in "
@@ -297,14 +297,14 @@ Partial Public Class OrderSearchForm
             '   ヘッダの検索SQL
             '=================================================================================================================================================================================
             strSQL.Length = 0
-            If AppGlobals.gunyDEN_SEARCH_TOP = 0 Then
+            If FK01.gunyDEN_SEARCH_TOP = 0 Then
                 ' DISTINCT is needed because joining detail rows gives one row per detail line. It
                 ' folds them back to one row per header.
                 strSQL.AppendLine("SELECT DISTINCT ")
             Else
                 ' Zero in gunyDEN_SEARCH_TOP means no row limit. Any other value caps the result,
                 ' so 500 gives "SELECT DISTINCT TOP 500".
-                strSQL.AppendLine("SELECT DISTINCT TOP " + CStr(AppGlobals.gunyDEN_SEARCH_TOP) + " ")
+                strSQL.AppendLine("SELECT DISTINCT TOP " + CStr(FK01.gunyDEN_SEARCH_TOP) + " ")
             End If
             strSQL.AppendLine(" JH.KAISYA_CD, ")
             strSQL.AppendLine(" JH.JDATA_NO, ")
@@ -441,10 +441,10 @@ Partial Public Class OrderSearchForm
             'ログデータを含める場合
             If radLogData_Include.Checked Then
                 strSQL.Length = 0
-                If AppGlobals.gunyDEN_SEARCH_TOP = 0 Then
+                If FK01.gunyDEN_SEARCH_TOP = 0 Then
                     strSQL.AppendLine("SELECT DISTINCT ")
                 Else
-                    strSQL.AppendLine("SELECT DISTINCT TOP " + CStr(AppGlobals.gunyDEN_SEARCH_TOP) + " ")
+                    strSQL.AppendLine("SELECT DISTINCT TOP " + CStr(FK01.gunyDEN_SEARCH_TOP) + " ")
                 End If
                 strSQL.AppendLine(" JHL.KAISYA_CD, ")
                 strSQL.AppendLine(" JHL.JDATA_NO, ")
@@ -573,21 +573,21 @@ Partial Public Class OrderSearchForm
                 End If
                 '見積No（FROM）
                 If txtMitNo_Fr.Text <> "" Then
-                    strSQL.AppendLine(" JHL.MIT_NO >= '" + DateHelper.Com06_ForSql(txtMitNo_Fr.Text.Trim.PadLeft(9), False) + "' AND ")
+                    strSQL.AppendLine(" JHL.MIT_NO >= '" + Com06.Com06_ForSql(txtMitNo_Fr.Text.Trim.PadLeft(9), False) + "' AND ")
                 End If
                 '見積No（TO）
                 If txtMitNo_To.Text <> "" Then
                     strSQL.AppendLine(" LTRIM(JHL.MIT_NO) <> '' AND ")
-                    strSQL.AppendLine(" JHL.MIT_NO <= '" + DateHelper.Com06_ForSql(txtMitNo_To.Text.Trim.PadLeft(9), False) + "' AND ")
+                    strSQL.AppendLine(" JHL.MIT_NO <= '" + Com06.Com06_ForSql(txtMitNo_To.Text.Trim.PadLeft(9), False) + "' AND ")
                 End If
                 '受注No（FROM）
                 If txtJyuNo_Fr.Text <> "" Then
-                    strSQL.AppendLine(" JHL.JYU_NO >= '" + DateHelper.Com06_ForSql(txtJyuNo_Fr.Text.Trim.PadLeft(9), False) + "' AND ")
+                    strSQL.AppendLine(" JHL.JYU_NO >= '" + Com06.Com06_ForSql(txtJyuNo_Fr.Text.Trim.PadLeft(9), False) + "' AND ")
                 End If
                 '受注No（TO）
                 If txtJyuNo_To.Text <> "" Then
                     strSQL.AppendLine(" LTRIM(JHL.JYU_NO) <> '' AND ")
-                    strSQL.AppendLine(" JHL.JYU_NO <= '" + DateHelper.Com06_ForSql(txtJyuNo_To.Text.Trim.PadLeft(9), False) + "' AND ")
+                    strSQL.AppendLine(" JHL.JYU_NO <= '" + Com06.Com06_ForSql(txtJyuNo_To.Text.Trim.PadLeft(9), False) + "' AND ")
                 End If
                 '出荷フラグ
                 Select Case True
@@ -606,7 +606,7 @@ Partial Public Class OrderSearchForm
                 If Trim(txtJyuYmd_To.Text) <> "" Then
                     strSQL.AppendLine(" JHL.DEN_YMD <= '" + txtJyuYmd_To.Text.Replace("'", "''") + "' AND ")
                 End If
-                If AppGlobals.gkinoJYU_USE_NOUKIMEISAI Then
+                If FK01.gkinoJYU_USE_NOUKIMEISAI Then
                     '納期年月日（FROM）
                     If Trim(txtNoukiYmd_Fr.Text) <> "" Then
                         strSQL.AppendLine(" JBL.NOUKI_YMD >= '" + txtNoukiYmd_Fr.Text.Replace("'", "''") + "' AND ")
@@ -646,11 +646,11 @@ Partial Public Class OrderSearchForm
                 End If
                 '摘要(LIKE)
                 If Trim(txtTekiNm_Like.Text) <> "" Then
-                    strSQL.AppendLine(" (LOWER(JHL.TEKI_NM1) LIKE LOWER(N'%" + DateHelper.Com06_ForSql(Trim(txtTekiNm_Like.Text), False) + "%') OR LOWER(JHL.TEKI_NM2) LIKE LOWER(N'%" + DateHelper.Com06_ForSql(Trim(txtTekiNm_Like.Text), False) + "%')) AND ")
+                    strSQL.AppendLine(" (LOWER(JHL.TEKI_NM1) LIKE LOWER(N'%" + Com06.Com06_ForSql(Trim(txtTekiNm_Like.Text), False) + "%') OR LOWER(JHL.TEKI_NM2) LIKE LOWER(N'%" + Com06.Com06_ForSql(Trim(txtTekiNm_Like.Text), False) + "%')) AND ")
                 End If
                 '得意先先方伝票No
                 If Trim(txtTokskTno.Text) <> "" Then
-                    strSQL.AppendLine(" LOWER(JHL.TOKSK_TNO) = LOWER('" & DateHelper.Com06_ForSql(Trim(txtTokskTno.Text), False) & "') AND ")
+                    strSQL.AppendLine(" LOWER(JHL.TOKSK_TNO) = LOWER('" & Com06.Com06_ForSql(Trim(txtTokskTno.Text), False) & "') AND ")
                 End If
                 '品番コード
                 If Trim(txtHinCd.Text) <> "" Then
@@ -658,7 +658,7 @@ Partial Public Class OrderSearchForm
                 End If
                 '件名(LIKE)
                 If Trim(txtKenmei_Like.Text) <> "" Then
-                    strSQL.AppendLine(" (LOWER(JHL.KENMEI) LIKE LOWER(N'%" + DateHelper.Com06_ForSql(Trim(txtKenmei_Like.Text), False) + "%')) AND ")
+                    strSQL.AppendLine(" (LOWER(JHL.KENMEI) LIKE LOWER(N'%" + Com06.Com06_ForSql(Trim(txtKenmei_Like.Text), False) + "%')) AND ")
                 End If
                 '品番分類１～６
                 If Trim(txtHinBnrCd1.Text) <> "" Then
@@ -684,7 +684,7 @@ Partial Public Class OrderSearchForm
                     Dim aryHinNmLike As String() = Trim(txtHinNm_Like.Text.Replace(Chr(-32448), " "c)).Split(" "c)
                     For Each itmHinNmLike As String In aryHinNmLike
                         If Trim(itmHinNmLike) <> "" Then
-                            strSQL.AppendLine(" ((LOWER(JBL.HIN_NM1) LIKE LOWER(N'%" + DateHelper.Com06_ForSql(Trim(itmHinNmLike), False) + "%') COLLATE Japanese_CI_AI )  OR (LOWER(JBL.KIKAKU) LIKE LOWER(N'%" + DateHelper.Com06_ForSql(Trim(itmHinNmLike), False) + "%') COLLATE Japanese_CI_AI )) AND ")
+                            strSQL.AppendLine(" ((LOWER(JBL.HIN_NM1) LIKE LOWER(N'%" + Com06.Com06_ForSql(Trim(itmHinNmLike), False) + "%') COLLATE Japanese_CI_AI )  OR (LOWER(JBL.KIKAKU) LIKE LOWER(N'%" + Com06.Com06_ForSql(Trim(itmHinNmLike), False) + "%') COLLATE Japanese_CI_AI )) AND ")
                         End If
                     Next
                 End If
@@ -694,7 +694,7 @@ Partial Public Class OrderSearchForm
                 End If
                 '備考(LIKE)
                 If Trim(txtBikou_Like.Text) <> "" Then
-                    strSQL.AppendLine(" (LOWER(JBL.BIKOU) LIKE LOWER(N'%" + DateHelper.Com06_ForSql(Trim(txtBikou_Like.Text), False) + "%')) AND ")
+                    strSQL.AppendLine(" (LOWER(JBL.BIKOU) LIKE LOWER(N'%" + Com06.Com06_ForSql(Trim(txtBikou_Like.Text), False) + "%')) AND ")
                 End If
                 Select Case True    'チェックマーク
                     Case radCheckMk_On.Checked
@@ -758,7 +758,7 @@ Partial Public Class OrderSearchForm
                 End If
                 '------------------------------------------------------------
                 '会社
-                strSQL.AppendLine(" JHL.KAISYA_CD = '" + AppGlobals.gstrKaiCd + "' ")
+                strSQL.AppendLine(" JHL.KAISYA_CD = '" + FK01.gstrKaiCd + "' ")
                 sql_HEAD_LOG = strSQL.ToString
             Else
                 ' An empty string marks that no log query was built. It is read only when the
@@ -769,12 +769,12 @@ Partial Public Class OrderSearchForm
             'ログデータを含める場合
             If radLogData_Include.Checked Then
                 strSQL.Length = 0
-                If AppGlobals.gunyDEN_SEARCH_TOP = 0 Then
+                If FK01.gunyDEN_SEARCH_TOP = 0 Then
                     strSQL.AppendLine("SELECT DISTINCT ")
                 Else
                     ' The cap is applied per branch and again here. With a cap of 100, up to 100
                     ' live and 100 log rows are unioned, and only 100 of those 200 are returned.
-                    strSQL.AppendLine("SELECT DISTINCT TOP " + CStr(AppGlobals.gunyDEN_SEARCH_TOP) + " ")
+                    strSQL.AppendLine("SELECT DISTINCT TOP " + CStr(FK01.gunyDEN_SEARCH_TOP) + " ")
                 End If
                 ' Outer DISTINCT removes duplicates that UNION ALL keeps. Live and log rows always
                 ' differ in LOG_FL_Dsp, so a live row and a log row never merge.

@@ -136,28 +136,28 @@ Partial Public Class OrderSearchForm
             sJDATA_NO = CStr(m_ds.Tables(0).Rows(spd1_Main.ActiveRowIndex).Item("JDATA_NO"))
 
             'パスの作成
-            Call IniFileHelper.Com05_PathBuild(AppGlobals.gstrExeDirNm, C_JYUDSP_EXENAME, sPathFile)
+            Call Com05.Com05_PathBuild(FK01.gstrExeDirNm, C_JYUDSP_EXENAME, sPathFile)
             '引数の作成
-            sParam = AppGlobals.gstrKaiCd & " " & _
-                     AppGlobals.gstrInpMan & " " & _
-                     AppGlobals.gstrTanmatu & " " & _
-                     AppGlobals.gstrTanmatuName & " " & _
+            sParam = FK01.gstrKaiCd & " " & _
+                     FK01.gstrInpMan & " " & _
+                     FK01.gstrTanmatu & " " & _
+                     FK01.gstrTanmatuName & " " & _
                      0 & " " & _
                      sJDATA_NO
 
             '起動PGIDの登録をする時、他のクライアントで既に登録されている場合
             ' →既に確認・起動されているので起動はしない
 
-            If CheckHyojiPG(C_JYUDSP_PGID, "受注参照", "詳細表示", sErrMsg) <> CommonDefinitions.Com01Err.Ok Then
+            If CheckHyojiPG(C_JYUDSP_PGID, "受注参照", "詳細表示", sErrMsg) <> Com01Def.Com01Err.Ok Then
                 Exit Try
             End If
 
             '先ずフォアグランドにする
             cr_lPgHwnd = Me.Handle
-            If AppGlobals.FK01_FncToTopGamen(cr_lPgHwnd, sErrMsg) < 0 Then Exit Try
+            If FK01.FK01_FncToTopGamen(cr_lPgHwnd, sErrMsg) < 0 Then Exit Try
 
-            cr_mcAppActRet = AppGlobals.FK01_FncEntry_PGID(C_JYUDSP_PGID, sKaisyaCd, sPgNm, sErrMsg, False)
-            If cr_mcAppActRet <> CommonDefinitions.Com01Err.Ok Then
+            cr_mcAppActRet = FK01.FK01_FncEntry_PGID(C_JYUDSP_PGID, sKaisyaCd, sPgNm, sErrMsg, False)
+            If cr_mcAppActRet <> Com01Def.Com01Err.Ok Then
                 ' A positive result means another terminal holds this program ID and needs the
                 ' message built here. A negative result keeps the message from FK01_FncEntry_PGID.
                 If cr_mcAppActRet > 0 Then
@@ -197,7 +197,7 @@ Partial Public Class OrderSearchForm
             If bFlg_SetReloadPgInfo = False Then
 
                 cr_lPgHwnd = Me.Handle
-                Call AppGlobals.FK01_FncToTopGamen(cr_lPgHwnd, "")
+                Call FK01.FK01_FncToTopGamen(cr_lPgHwnd, "")
                 Me.Enabled = True
 
                 If sErrMsg <> "" Then
@@ -208,8 +208,8 @@ Partial Public Class OrderSearchForm
                 ' process did not start. Once the process has started, the registration is not
                 ' cleared here.
                 If bFlg_FncEntry_PGID = True AndAlso bFlg_StartNew = False Then
-                    cr_mcAppActRet = AppGlobals.FK01_FncClear_PGID(C_JYUDSP_PGID, sErrMsg)
-                    If cr_mcAppActRet <> CommonDefinitions.Com01Err.Ok Then
+                    cr_mcAppActRet = FK01.FK01_FncClear_PGID(C_JYUDSP_PGID, sErrMsg)
+                    If cr_mcAppActRet <> Com01Def.Com01Err.Ok Then
                         MessageBox.Show(sErrMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     End If
                 End If
@@ -225,17 +225,17 @@ Partial Public Class OrderSearchForm
         Try
 
             'バックグラウンド処理
-            e.Result = CommonDefinitions.Com01Err.Err
+            e.Result = Com01Def.Com01Err.Err
             m_sBgErrMsg = ""
 
-            Select Case AppGlobals.gcnnMain.ExecuteAdapter(m_sSql, m_ds, "")
+            Select Case FK01.gcnnMain.ExecuteAdapter(m_sSql, m_ds, "")
 
-                Case CommonDefinitions.Com01Err.Ok
-                    e.Result = CommonDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
+                    e.Result = Com01Def.Com01Err.Ok
 
-                Case CommonDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
 
-                    e.Result = CommonDefinitions.Com01Err.Inv
+                    e.Result = Com01Def.Com01Err.Inv
 
                 Case Else
 
@@ -265,7 +265,7 @@ Partial Public Class OrderSearchForm
         Try
 
             ' Only Err counts as failure here. Inv from the query still binds m_ds to the grid.
-            If CType(e.Result, CommonDefinitions.Com01Err) = CommonDefinitions.Com01Err.Err Then
+            If CType(e.Result, Com01Def.Com01Err) = Com01Def.Com01Err.Err Then
                 If m_sBgErrMsg <> "" Then
                     sErrMsg = m_sBgErrMsg
                 Else
@@ -351,7 +351,7 @@ Partial Public Class OrderSearchForm
 
         Try
 
-            e.Result = CInt(CommonDefinitions.Com01Err.Err)
+            e.Result = CInt(Com01Def.Com01Err.Err)
             m_sBgErrMsg = ""
 
             '起動ＰＧの監視
@@ -362,10 +362,10 @@ Partial Public Class OrderSearchForm
                 ' Only Ok ends the wait normally. Any other result ends the sub with Result still
                 ' Err, so the completed handler shows m_sBgErrMsg.
                 Select Case ReadPgHandle(C_JYUDSP_PGID, m_sBgErrMsg)
-                    Case CommonDefinitions.Com01Err.Ok
+                    Case Com01Def.Com01Err.Ok
                         '終了した場合　この状態になる
                         Exit Do
-                    Case CommonDefinitions.Com01Err.Inv
+                    Case Com01Def.Com01Err.Inv
                         nPgCnt = nPgCnt + 1
                         ' With a 100 ms sleep, 501 Inv results take about 50 seconds plus query
                         ' time. After that the loop stops and still reports Ok.
@@ -377,7 +377,7 @@ Partial Public Class OrderSearchForm
                 End Select
             Loop
 
-            e.Result = CInt(CommonDefinitions.Com01Err.Ok)
+            e.Result = CInt(Com01Def.Com01Err.Ok)
 
         Catch ex As Exception
             'ロールバック不要
@@ -399,7 +399,7 @@ Partial Public Class OrderSearchForm
 
         Try
 
-            If CType(e.Result, CommonDefinitions.Com01Err) <> CommonDefinitions.Com01Err.Ok Then
+            If CType(e.Result, Com01Def.Com01Err) <> Com01Def.Com01Err.Ok Then
                 If m_sBgErrMsg <> "" Then
                     sErrMsg = m_sBgErrMsg
                 Else
@@ -428,24 +428,24 @@ Partial Public Class OrderSearchForm
     Private Function CheckHyojiPG(ByVal PI_TargetPgId As String, ByVal PI_TargetPgNm As String, ByVal PI_SyoriNm As String, ByRef PO_ErrMsg As String) As Integer
 
         Dim lPgHwnd As IntPtr
-        CheckHyojiPG = CommonDefinitions.Com01Err.Err
+        CheckHyojiPG = Com01Def.Com01Err.Err
 
         Try
             PO_ErrMsg = ""
 
             Do
                 '画面起動済みの場合、フォアグランド表示
-                Select Case AppGlobals.FK01_FncCheckHyojiPG(PI_TargetPgId, lPgHwnd, PO_ErrMsg)
+                Select Case FK01.FK01_FncCheckHyojiPG(PI_TargetPgId, lPgHwnd, PO_ErrMsg)
 
-                    Case CommonDefinitions.Com01Err.Ok
+                    Case Com01Def.Com01Err.Ok
                         Exit Do
 
                     ' While the target screen is still shown, the user is asked again each pass
                     ' until it is closed (Ok) or the user cancels.
-                    Case CommonDefinitions.Com01Err.Inv
+                    Case Com01Def.Com01Err.Inv
                         '先ずフォアグランドにする
 
-                        If AppGlobals.FK01_FncToTopGamen(lPgHwnd, PO_ErrMsg) < 0 Then 'エラー
+                        If FK01.FK01_FncToTopGamen(lPgHwnd, PO_ErrMsg) < 0 Then 'エラー
                             Exit Function
                         End If
                         If MessageBox.Show(PI_TargetPgNm & "画面は表示中です。" & PI_TargetPgNm & "画面を閉じてからOKボタンをクリックしてください。" & _
@@ -460,7 +460,7 @@ Partial Public Class OrderSearchForm
                 End Select
             Loop
 
-            CheckHyojiPG = CommonDefinitions.Com01Err.Ok
+            CheckHyojiPG = Com01Def.Com01Err.Ok
 
         Catch ex As Exception
             Dim st As New StackTrace(0)
@@ -477,8 +477,8 @@ Partial Public Class OrderSearchForm
 
         Dim sSql As String
         Dim dsList As DataSet = Nothing
-        Dim retc As CommonDefinitions.Com01Err
-        ReadPgHandle = CommonDefinitions.Com01Err.Err
+        Dim retc As Com01Def.Com01Err
+        ReadPgHandle = Com01Def.Com01Err.Err
 
         Try
             PO_ErrMsg = ""
@@ -495,23 +495,23 @@ Partial Public Class OrderSearchForm
             sSql = sSql & " HWND <> 0 AND "
             ' Single quotes are doubled so that the values stay inside their SQL string literals.
             sSql = sSql & " PG_ID = '" & Replace(PI_PgId, "'", "''") & "' AND "
-            sSql = sSql & " TANID = '" & Replace(AppGlobals.gstrTanmatu, "'", "''") & "' AND "
-            sSql = sSql & " KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' "
+            sSql = sSql & " TANID = '" & Replace(FK01.gstrTanmatu, "'", "''") & "' AND "
+            sSql = sSql & " KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
             dsList = New DataSet
-            retc = AppGlobals.gcnnMain.ExecuteAdapter(sSql, dsList, "")
+            retc = FK01.gcnnMain.ExecuteAdapter(sSql, dsList, "")
 
             'データ読込
-            If retc <> CommonDefinitions.Com01Err.Ok Then
-                If retc = CommonDefinitions.Com01Err.Inv Then
-                    ReadPgHandle = CommonDefinitions.Com01Err.Inv
+            If retc <> Com01Def.Com01Err.Ok Then
+                If retc = Com01Def.Com01Err.Inv Then
+                    ReadPgHandle = Com01Def.Com01Err.Inv
                 Else
                     PO_ErrMsg = "起動PGテーブルの読み込みに失敗しました。"
                 End If
                 Exit Try
             End If
 
-            ReadPgHandle = CommonDefinitions.Com01Err.Ok
+            ReadPgHandle = Com01Def.Com01Err.Ok
 
         Catch ex As Exception
             Dim st As New StackTrace(0)

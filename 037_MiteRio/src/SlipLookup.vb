@@ -1,7 +1,7 @@
 Option Strict On
 Option Explicit On
 
-Module SlipLookup
+Public Module SlipLookup
 
   '------------------------------------------------------------------------------------------------------------------------------------
   Private Const C_MODULE_NAME As String = "FK03Nsk"   '自分のクラス名を入れる
@@ -35,7 +35,7 @@ Module SlipLookup
     ''' <summary>
     ''' 4 marks a history row; rows from the live header table carry 0.
     ''' </summary>
-    Dim LOG_FL As Definitions.genmLogKbn       'ログフラグ（履歴用）　4=履歴
+    Dim LOG_FL As FKDef.genmLogKbn       'ログフラグ（履歴用）　4=履歴
 
     Dim DENKU_RM As String                     '伝票区分名
     Dim InWarehouseName As String              '入出庫・受入倉庫名
@@ -69,7 +69,7 @@ Module SlipLookup
       INPMAN = ""
       CNTER = -1
 
-      LOG_FL = CType(0, Definitions.genmLogKbn)
+      LOG_FL = CType(0, FKDef.genmLogKbn)
 
       DENKU_RM = ""
       InWarehouseName = ""
@@ -218,16 +218,16 @@ ExitProgram:
                                      ) As Integer
     ' Any path that sets neither 0 nor 15 returns -255.
     Dim Retn As Integer = -255
-    Dim LornefenErr As CommonDefinitions.Com01Err
+    Dim LornefenErr As Com01Def.Com01Err
     Dim SQLStr As String
     Dim DS As DataSet = Nothing
     Try
       PO_ErrMsg = ""
       SQLStr = MakeSqlRead(PI_DataNo, 0)
       DS = New DataSet
-      LornefenErr = AppGlobals.gcnnMain.ExecuteAdapter(SQLStr, DS, "")
+      LornefenErr = FK01.gcnnMain.ExecuteAdapter(SQLStr, DS, "")
       If LornefenErr <> 0 Then
-        If LornefenErr = CommonDefinitions.Com01Err.Inv Then
+        If LornefenErr = Com01Def.Com01Err.Inv Then
           Retn = 15
           GoTo ExitProgram
         End If
@@ -271,7 +271,7 @@ ExitProgram:
                                     , ByRef PO_ErrMsg As String _
                                      ) As Integer
     Dim Retn As Integer = -255
-    Dim LornefenErr As CommonDefinitions.Com01Err
+    Dim LornefenErr As Com01Def.Com01Err
     Dim SQLStr As String
     Dim DS As DataSet = Nothing
     Dim Struct As New SlipRecord
@@ -288,9 +288,9 @@ ExitProgram:
 
       SQLStr = MakeSqlRead(0, PI_DenNo)
       DS = New DataSet
-      LornefenErr = AppGlobals.gcnnMain.ExecuteAdapter(SQLStr, DS, "")
+      LornefenErr = FK01.gcnnMain.ExecuteAdapter(SQLStr, DS, "")
       If LornefenErr <> 0 Then
-        If LornefenErr = CommonDefinitions.Com01Err.Inv Then
+        If LornefenErr = Com01Def.Com01Err.Inv Then
           Retn = 15
           GoTo ExitProgram
         End If
@@ -408,7 +408,7 @@ ExitProgram:
     End If
     ' Each optional filter ends in AND, so this company condition must stay last to close the
     ' WHERE clause. Quotes in the company code are doubled.
-    StrRtn &= " NSH.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' "
+    StrRtn &= " NSH.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
     StrRtn &= ")"
 
     ' UNION ALL pairs columns by position, so both SELECT lists must keep the same columns in the
@@ -477,7 +477,7 @@ ExitProgram:
     ' Only history rows flagged 4 come from the log table. Live header rows get LOG_FL 0 in the
     ' first branch.
     StrRtn &= " NSHL.LOG_FL = " & CStr(4) & " AND "
-    StrRtn &= " NSHL.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' "
+    StrRtn &= " NSHL.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
     StrRtn &= ")"
 
     StrRtn &= " ) AS NSHA "
@@ -518,7 +518,7 @@ ExitProgram:
     PO_Struct.INPMAN = CStr(PI_dr("INPMAN")).Trim
     PO_Struct.CNTER = CInt(PI_dr("CNTER"))
 
-    PO_Struct.LOG_FL = CType(CInt(PI_dr("LOG_FL")), Definitions.genmLogKbn)
+    PO_Struct.LOG_FL = CType(CInt(PI_dr("LOG_FL")), FKDef.genmLogKbn)
 
     PO_Struct.DENKU_RM = CStr(PI_dr("DENKU_RM")).Trim
     PO_Struct.InWarehouseName = CStr(PI_dr("NYUSOUKO_RM")).Trim

@@ -127,7 +127,7 @@ Partial Public Class SlipSearchForm
             End If
 
             '事業コンボセット
-            If ComboHelper.FK04_SetCombo_Jigyou(True, PO_ErrMsg, cboJigyou) < 0 Then
+            If FK04.FK04_SetCombo_Jigyou(True, PO_ErrMsg, cboJigyou) < 0 Then
                 GoTo EndRtn
             End If
 
@@ -140,7 +140,7 @@ Partial Public Class SlipSearchForm
             lblHinBnr6_Title.Text = gstrHIN_BNR6.Trim()
 
             '頭品種コンボセット
-            If ComboHelper.FK04_SetCombo_HinSyu(True, "7", PO_ErrMsg, cboHinSyu) < 0 Then
+            If FK04.FK04_SetCombo_HinSyu(True, "7", PO_ErrMsg, cboHinSyu) < 0 Then
                 GoTo EndRtn
             End If
 

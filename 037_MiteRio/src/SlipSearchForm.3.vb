@@ -3,9 +3,9 @@ Option Explicit On
 Imports System.Runtime.InteropServices.Marshal
 Imports System.ComponentModel
 
-Imports MiteRio.Definitions
+Imports MiteRio.FKDef
 Imports MiteRio.HBDef
-Imports MiteRio.AppGlobals
+Imports MiteRio.FK01
 Imports MiteRio.SlipLookup
 
 Imports GrapeCity.Win.Editors
@@ -49,8 +49,8 @@ Partial Public Class SlipSearchForm
 
             ' Only the login-office setting preselects the user's office. Every other setting
             ' falls back to the first entry.
-            If AppGlobals.gunyKNSK_INIT_JIGYOU = Definitions.genmKnskInitJigyou.LoginJigyou Then
-                ComboHelper.FK04_GetComboSelectIndex(CObj(cboJigyou), AppGlobals.gstrInpJigyou, True, 0, 0)
+            If FK01.gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
+                FK04.FK04_GetComboSelectIndex(CObj(cboJigyou), FK01.gstrInpJigyou, True, 0, 0)
             Else
                 cboJigyou.SelectedIndex = 0
             End If
@@ -146,7 +146,7 @@ Partial Public Class SlipSearchForm
 
             ' ShrinkJoken2Panel decides by Visible, so fields hidden here let their panel collapse
             ' if that runs afterwards.
-            If Not AppGlobals.gkinoNYUSYUKO_USE_JYUNOMEISAI Then
+            If Not FK01.gkinoNYUSYUKO_USE_JYUNOMEISAI Then
                 lblJyuNo_Title.Visible = False
                 With CType(txtJyuNo, Control)
                     .Enabled = False
@@ -154,7 +154,7 @@ Partial Public Class SlipSearchForm
                 End With
             End If
 
-            If Not AppGlobals.gkinoNYUSYUKO_USE_TEKIYOU Then
+            If Not FK01.gkinoNYUSYUKO_USE_TEKIYOU Then
                 lblTekiNm_Title.Visible = False
                 With CType(txtTekiNm_Like, Control)
                     .Enabled = False
@@ -380,10 +380,10 @@ Partial Public Class SlipSearchForm
 
             ' Zero means no row limit and leaves the label blank. Otherwise the limit is shown
             ' with thousands separators, e.g. 1000 gives "上位1,000件まで表示".
-            If AppGlobals.gunyDEN_SEARCH_TOP = 0 Then
+            If FK01.gunyDEN_SEARCH_TOP = 0 Then
                 lblSrsrchTop.Text = ""
             Else
-                lblSrsrchTop.Text = "上位" & AppGlobals.gunyDEN_SEARCH_TOP.ToString("#,##0") & "件まで表示"
+                lblSrsrchTop.Text = "上位" & FK01.gunyDEN_SEARCH_TOP.ToString("#,##0") & "件まで表示"
             End If
 
             ' The previous result set is disposed before a fresh one is created for the worker to

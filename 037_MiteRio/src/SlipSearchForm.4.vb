@@ -100,7 +100,7 @@ Partial Public Class SlipSearchForm
                 ' The order number is padded on the left with spaces to 9 characters before the
                 ' comparison. For example, "123" becomes six spaces followed by "123". Text that
                 ' is already 9 characters or longer stays as it is.
-                strBuf.AppendLine(" NSB.JYU_NO = '" & DateHelper.Com06_ForSql(Me.txtJyuNo.Text.Trim.PadLeft(9), False) & "' AND ")
+                strBuf.AppendLine(" NSB.JYU_NO = '" & Com06.Com06_ForSql(Me.txtJyuNo.Text.Trim.PadLeft(9), False) & "' AND ")
                 SQL_SOUKO_MEISAI = True
             End If
             '摘要名
@@ -108,7 +108,7 @@ Partial Public Class SlipSearchForm
                 ' LOWER on both sides makes the match case-insensitive whatever the column
                 ' collation is. The text may occur anywhere in either TEKI_NM1 or TEKI_NM2, and
                 ' the N prefix keeps the literal Unicode.
-                strBuf.AppendLine(" (LOWER(NSH.TEKI_NM1) LIKE LOWER(N'%" & DateHelper.Com06_ForSql(Trim(Me.txtTekiNm_Like.Text), False) & "%') " & " OR LOWER(NSH.TEKI_NM2) LIKE LOWER(N'%" & DateHelper.Com06_ForSql(Trim(Me.txtTekiNm_Like.Text), False) & "%')) AND ")
+                strBuf.AppendLine(" (LOWER(NSH.TEKI_NM1) LIKE LOWER(N'%" & Com06.Com06_ForSql(Trim(Me.txtTekiNm_Like.Text), False) & "%') " & " OR LOWER(NSH.TEKI_NM2) LIKE LOWER(N'%" & Com06.Com06_ForSql(Trim(Me.txtTekiNm_Like.Text), False) & "%')) AND ")
             End If
             '商品コード
             If Trim(Me.txtHinCd.Text) <> "" Then
@@ -160,7 +160,7 @@ Partial Public Class SlipSearchForm
                         ' conditions. Doubled spaces produce empty words, which are skipped.
                         ' Japanese_CI_AI ignores case and accents, and since neither KS nor WS is
                         ' given, it also ignores kana type and character width.
-                        strBuf.AppendLine("  ((LOWER(NSB.HIN_NM1) LIKE LOWER(N'%" & DateHelper.Com06_ForSql(Trim(w_str), False) & "%') COLLATE Japanese_CI_AI )  " & "OR (LOWER(NSB.KIKAKU) LIKE LOWER(N'%" & DateHelper.Com06_ForSql(Trim(w_str), False) & "%') COLLATE Japanese_CI_AI )) AND ")
+                        strBuf.AppendLine("  ((LOWER(NSB.HIN_NM1) LIKE LOWER(N'%" & Com06.Com06_ForSql(Trim(w_str), False) & "%') COLLATE Japanese_CI_AI )  " & "OR (LOWER(NSB.KIKAKU) LIKE LOWER(N'%" & Com06.Com06_ForSql(Trim(w_str), False) & "%') COLLATE Japanese_CI_AI )) AND ")
                     End If
                 Next
                 SQL_SOUKO_MEISAI = True
@@ -172,7 +172,7 @@ Partial Public Class SlipSearchForm
             End If
             '備考
             If Trim(Me.txtBikou_Like.Text) <> "" Then
-                strBuf.AppendLine(" (LOWER(NSB.BIKOU) LIKE LOWER(N'%" & DateHelper.Com06_ForSql(Trim(Me.txtBikou_Like.Text), False) & "%')) AND ")
+                strBuf.AppendLine(" (LOWER(NSB.BIKOU) LIKE LOWER(N'%" & Com06.Com06_ForSql(Trim(Me.txtBikou_Like.Text), False) & "%')) AND ")
                 SQL_SOUKO_MEISAI = True
             End If
             'チェックマーク
@@ -584,11 +584,11 @@ Partial Public Class SlipSearchForm
                 End If
                 '受注番号
                 If Me.txtJyuNo.Text <> "" Then
-                    strBuf.AppendLine(" NSBL.JYU_NO = '" & DateHelper.Com06_ForSql(Me.txtJyuNo.Text.Trim.PadLeft(9), False) & "' AND ")
+                    strBuf.AppendLine(" NSBL.JYU_NO = '" & Com06.Com06_ForSql(Me.txtJyuNo.Text.Trim.PadLeft(9), False) & "' AND ")
                 End If
                 '摘要名
                 If Trim(Me.txtTekiNm_Like.Text) <> "" Then
-                    strBuf.AppendLine(" (LOWER(NSHL.TEKI_NM1) LIKE LOWER(N'%" & DateHelper.Com06_ForSql(Trim(Me.txtTekiNm_Like.Text), False) & "%') " & " OR LOWER(NSHL.TEKI_NM2) LIKE LOWER(N'%" & DateHelper.Com06_ForSql(Trim(Me.txtTekiNm_Like.Text), False) & "%')) AND ")
+                    strBuf.AppendLine(" (LOWER(NSHL.TEKI_NM1) LIKE LOWER(N'%" & Com06.Com06_ForSql(Trim(Me.txtTekiNm_Like.Text), False) & "%') " & " OR LOWER(NSHL.TEKI_NM2) LIKE LOWER(N'%" & Com06.Com06_ForSql(Trim(Me.txtTekiNm_Like.Text), False) & "%')) AND ")
                 End If
                 '商品コード
                 If Trim(Me.txtHinCd.Text) <> "" Then
@@ -632,7 +632,7 @@ Partial Public Class SlipSearchForm
 
                     For Each w_str In w_ary
                         If Trim(w_str) <> "" Then
-                            strBuf.AppendLine(" ((LOWER(NSBL.HIN_NM1) LIKE LOWER(N'%" & DateHelper.Com06_ForSql(Trim(w_str), False) & "%') COLLATE Japanese_CI_AI )  " & "OR (LOWER(NSBL.KIKAKU) LIKE LOWER(N'%" & DateHelper.Com06_ForSql(Trim(w_str), False) & "%') COLLATE Japanese_CI_AI )) AND ")
+                            strBuf.AppendLine(" ((LOWER(NSBL.HIN_NM1) LIKE LOWER(N'%" & Com06.Com06_ForSql(Trim(w_str), False) & "%') COLLATE Japanese_CI_AI )  " & "OR (LOWER(NSBL.KIKAKU) LIKE LOWER(N'%" & Com06.Com06_ForSql(Trim(w_str), False) & "%') COLLATE Japanese_CI_AI )) AND ")
                         End If
                     Next
                 End If
@@ -642,7 +642,7 @@ Partial Public Class SlipSearchForm
                 End If
                 '備考
                 If Trim(Me.txtBikou_Like.Text) <> "" Then
-                    strBuf.AppendLine(" (LOWER(NSBL.BIKOU) LIKE LOWER(N'%" & DateHelper.Com06_ForSql(Trim(Me.txtBikou_Like.Text), False) & "%')) AND ")
+                    strBuf.AppendLine(" (LOWER(NSBL.BIKOU) LIKE LOWER(N'%" & Com06.Com06_ForSql(Trim(Me.txtBikou_Like.Text), False) & "%')) AND ")
                 End If
                 'チェックマーク
                 Select Case True

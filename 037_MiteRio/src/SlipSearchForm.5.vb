@@ -122,9 +122,9 @@ Partial Public Class SlipSearchForm
             ' The active sheet row is used as the table row index.
             strDenNo = m_ds.Tables(0).Rows(spd1_Main.ActiveRowIndex).Item("DATA_NO")
             ' 実行モジュールの作成
-            Call IniFileHelper.Com05_PathBuild(AppGlobals.gstrExeDirNm, C_NSKDSP_EXENAME, strExeFullPath)
+            Call Com05.Com05_PathBuild(FK01.gstrExeDirNm, C_NSKDSP_EXENAME, strExeFullPath)
             ' パラメータの設定
-            strExeArg = AppGlobals.gstrKaiCd & " " & AppGlobals.gstrInpMan & " " & AppGlobals.gstrTanmatu & " " & AppGlobals.gstrTanmatuName & " " & 0 & " " & strDenNo
+            strExeArg = FK01.gstrKaiCd & " " & FK01.gstrInpMan & " " & FK01.gstrTanmatu & " " & FK01.gstrTanmatuName & " " & 0 & " " & strDenNo
             ' 伝票表示プログラムが表示中の場合は表示
             ' 非表示の場合は伝票表示プログラムを起動させない
             If CheckHyojiPG(C_NSKDSP_PGID, "入出庫参照", "詳細表示", strErrMsg) <> 0 Then
@@ -133,12 +133,12 @@ Partial Public Class SlipSearchForm
             '明示的に上からかぶさってるウィンドウを前面にだす(でないと、移動確認ダイアログが裏に出る事がある）
             nhWnd = Me.Handle
             ' Exit Sub here still runs Finally, which re-enables the form.
-            If AppGlobals.FK01_FncToTopGamen(nhWnd, strErrMsg) < 0 Then
+            If FK01.FK01_FncToTopGamen(nhWnd, strErrMsg) < 0 Then
                 Exit Sub
             End If
             ' 起動ﾃｰﾌﾞﾙに登録済だった場合は起動しておいて起動ﾃｰﾌﾞﾙを更新しないのは
             ' 入出庫参照⇒伝票表示⇒入出庫参照⇒伝票表示　って使い方されるから
-            nErrCode = AppGlobals.FK01_FncEntry_PGID(C_NSKDSP_PGID, strInpManType, strInpMan, strErrMsg, False)
+            nErrCode = FK01.FK01_FncEntry_PGID(C_NSKDSP_PGID, strInpManType, strInpMan, strErrMsg, False)
             If nErrCode <> 0 Then
                 If nErrCode > 0 Then
                     m_sBgErrMsg = "他の端末で 『" & strInpMan & "』 が起動されているため、" & vbCrLf & _
@@ -169,7 +169,7 @@ Partial Public Class SlipSearchForm
             If Not bStarted Then
                 nhWnd = Me.Handle
                 Dim dmy As String = ""
-                AppGlobals.FK01_FncToTopGamen(nhWnd, dmy)
+                FK01.FK01_FncToTopGamen(nhWnd, dmy)
                 Me.Enabled = True
                 If strErrMsg <> "" Then
                     MessageBox.Show(strErrMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -180,7 +180,7 @@ Partial Public Class SlipSearchForm
                     ' The entry was registered but the viewer never started, so it is cleared here
                     ' to keep the ID from staying claimed. Once the process has started, the entry
                     ' is left in place.
-                    nErrCode = AppGlobals.FK01_FncClear_PGID(C_NSKDSP_PGID, strErrMsg)
+                    nErrCode = FK01.FK01_FncClear_PGID(C_NSKDSP_PGID, strErrMsg)
                     If nErrCode <> 0 Then
                         MessageBox.Show(strErrMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     End If
@@ -196,20 +196,20 @@ Partial Public Class SlipSearchForm
     Private Sub bgwKnsk_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bgwKnsk.DoWork
         ' Runs off the UI thread and fills m_ds for the completion handler. The result starts as
         ' Err, so any code other than Ok or Inv, or an exception, reports failure.
-        Dim nRet As CommonDefinitions.Com01Err
+        Dim nRet As Com01Def.Com01Err
 
         Try
             ' 前処理
-            e.Result = CommonDefinitions.Com01Err.Err
+            e.Result = Com01Def.Com01Err.Err
             m_sBgErrMsg = ""
 
             ' 処理
-            nRet = AppGlobals.gcnnMain.ExecuteAdapter(m_sSql, m_ds, "")
+            nRet = FK01.gcnnMain.ExecuteAdapter(m_sSql, m_ds, "")
             Select Case nRet
-                Case CommonDefinitions.Com01Err.Ok
-                    e.Result = CommonDefinitions.Com01Err.Ok
-                Case CommonDefinitions.Com01Err.Inv
-                    e.Result = CommonDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Ok
+                    e.Result = Com01Def.Com01Err.Ok
+                Case Com01Def.Com01Err.Inv
+                    e.Result = Com01Def.Com01Err.Inv
                 Case Else
                     m_sBgErrMsg = "データの読み込みに失敗しました。"
             End Select
@@ -399,11 +399,11 @@ Partial Public Class SlipSearchForm
         Try
             PO_ErrMsg = ""
             Do
-                nRtn = AppGlobals.FK01_FncCheckHyojiPG(PI_TargetPgId, lngHwnd, PO_ErrMsg)
+                nRtn = FK01.FK01_FncCheckHyojiPG(PI_TargetPgId, lngHwnd, PO_ErrMsg)
                 If nRtn = 0 Then
                     Exit Do
                 ElseIf nRtn = 15 Then
-                    If AppGlobals.FK01_FncToTopGamen(lngHwnd, PO_ErrMsg) >= 0 Then
+                    If FK01.FK01_FncToTopGamen(lngHwnd, PO_ErrMsg) >= 0 Then
                         If DialogResult.Cancel = MessageBox.Show(PI_TargetPgNm & "画面は表示中です。" & PI_TargetPgNm & "画面を閉じてからOKボタンをクリックしてください。" & vbCrLf & PI_SyoriNm & "をしない場合は「キャンセル」をクリックしてください", C_GAMEN_NAME, MessageBoxButtons.OKCancel, MessageBoxIcon.Warning) Then
                             GoTo L_Return
                         End If
@@ -433,7 +433,7 @@ L_Return:
 
         Dim strSQL As String
         Dim ds As DataSet = Nothing
-        Dim nErrCode As CommonDefinitions.Com01Err
+        Dim nErrCode As Com01Def.Com01Err
 
         ReadPgHandle = -255
 
@@ -459,13 +459,13 @@ L_Return:
             ' Single quotes are doubled so each value stays inside its SQL string literal; A'B
             ' becomes 'A''B'.
             strSQL = strSQL & " PG_ID = '" & Replace(PI_PgId, "'", "''") & "' AND "
-            strSQL = strSQL & " TANID = '" & Replace(AppGlobals.gstrTanmatu, "'", "''") & "' AND "
-            strSQL = strSQL & " KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' "
+            strSQL = strSQL & " TANID = '" & Replace(FK01.gstrTanmatu, "'", "''") & "' AND "
+            strSQL = strSQL & " KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
             ds = New DataSet
-            nErrCode = AppGlobals.gcnnMain.ExecuteAdapter(strSQL, ds, "")
+            nErrCode = FK01.gcnnMain.ExecuteAdapter(strSQL, ds, "")
             If nErrCode <> 0 Then
-                If nErrCode = CommonDefinitions.Com01Err.Inv Then
+                If nErrCode = Com01Def.Com01Err.Inv Then
                     ReadPgHandle = 15
                 Else
                     PO_ErrMsg = "起動PGテーブルの読み込みに失敗しました。"

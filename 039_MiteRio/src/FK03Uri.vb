@@ -109,9 +109,9 @@ Public Module FK03Uri
         ''' <summary>御担当  (D11_URI_HD.GOTANTOU)</summary>
         Public GOTANTOU As String
         ''' <summary>現掛区分  (D11_URI_HD.GENKAKE_FL)</summary>
-        Public GENKAKE_FL As FormDefinitions.genmGenKakeFl
+        Public GENKAKE_FL As FKDef.genmGenKakeFl
         ''' <summary>消費税処理区分  (D11_URI_HD.TAX_PROC_FL)</summary>
-        Public TAX_PROC_FL As FormDefinitions.genmTaxProcFl
+        Public TAX_PROC_FL As FKDef.genmTaxProcFl
         ''' <summary>受注データNo.  (D11_URI_HD.JDATA_NO)</summary>
         Public JDATA_NO As Integer
         ''' <summary>受注No.  (D11_URI_HD.JYU_NO)</summary>
@@ -145,7 +145,7 @@ Public Module FK03Uri
         ''' <summary>締処理年月日  (D11_URI_HD.SIME_YMD)</summary>
         Public SIME_YMD As String
         ''' <summary>計上済区分  (D11_URI_HD.KEIJO_FL)</summary>
-        Public KEIJO_FL As FormDefinitions.genmKeijoFl
+        Public KEIJO_FL As FKDef.genmKeijoFl
         ''' <summary>摘要コード  (D11_URI_HD.TEKI_CD)</summary>
         Public TEKI_CD As String
         ''' <summary>摘要名１  (D11_URI_HD.TEKI_NM1)</summary>
@@ -163,7 +163,7 @@ Public Module FK03Uri
         ''' <summary>ラベル発行  (D11_URI_HD.RABEL_FL)</summary>
         Public RABEL_FL As Integer
         ''' <summary>転送処理区分  (D11_URI_HD.TENSO_FL)</summary>
-        Public TENSO_FL As FormDefinitions.genmTensoFl
+        Public TENSO_FL As FKDef.genmTensoFl
         ''' <summary>請求発行済区分  (D11_URI_HD.SEIQ_FL)</summary>
         Public SEIQ_FL As Integer
         ''' <summary>登録年月日時刻  (D11_URI_HD.TRK_YMD)</summary>
@@ -177,7 +177,7 @@ Public Module FK03Uri
         ''' <summary>カウンタ  (D11_URI_HD.CNTER)</summary>
         Public CNTER As Integer
         ''' <summary>ログ区分  (D11_URI_HD.LOG_FL)</summary>
-        Public LOG_FL As FormDefinitions.genmLogKbn
+        Public LOG_FL As FKDef.genmLogKbn
 
         '以下 ファイルから読み込んで設定する項目
 
@@ -214,8 +214,8 @@ Public Module FK03Uri
             Me.KOSUU = 0
             Me.MAISUU = 0
             Me.GOTANTOU = ""
-            Me.GENKAKE_FL = FormDefinitions.genmGenKakeFl.Kake
-            Me.TAX_PROC_FL = FormDefinitions.genmTaxProcFl.SeiqSoto
+            Me.GENKAKE_FL = FKDef.genmGenKakeFl.Kake
+            Me.TAX_PROC_FL = FKDef.genmTaxProcFl.SeiqSoto
             Me.JDATA_NO = 0
             Me.JYU_NO = ""
             Me.TOKSK_TNO = ""
@@ -232,7 +232,7 @@ Public Module FK03Uri
             Me.ADR2 = ""
             Me.TELNO = ""
             Me.SIME_YMD = ""
-            Me.KEIJO_FL = FormDefinitions.genmKeijoFl.Mi
+            Me.KEIJO_FL = FKDef.genmKeijoFl.Mi
             Me.TEKI_CD = ""
             Me.TEKI_NM1 = ""
             Me.TEKI_NM2 = ""
@@ -241,7 +241,7 @@ Public Module FK03Uri
             Me.DEN_FL = 0
             Me.OKURI_FL = 0
             Me.RABEL_FL = 0
-            Me.TENSO_FL = FormDefinitions.genmTensoFl.Mi
+            Me.TENSO_FL = FKDef.genmTensoFl.Mi
             Me.SEIQ_FL = 0
             Me.TRK_YMD = ""
             Me.MNT_YMD = ""
@@ -251,7 +251,7 @@ Public Module FK03Uri
             ' row whose counter is 0.
             Me.CNTER = -1
             ' 0 is the same value the query writes as LOG_FL for rows from the current table.
-            Me.LOG_FL = CType(0, FormDefinitions.genmLogKbn)
+            Me.LOG_FL = CType(0, FKDef.genmLogKbn)
             '以下 ファイルから読み込んで設定する項目
             Me.TIKU_NM = ""
             Me.TOKSK_RM = ""
@@ -392,7 +392,7 @@ Public Module FK03Uri
         ' Return codes: 0 when a row was read; 15 when ExecuteAdapter reports Com01Err.Inv,
         ' with PO_ErrMsg left empty; -255 on any other failure, with PO_ErrMsg set.
         Dim WW_rtn As Integer = -255
-        Dim WW_RtnSQL As CommonDefs.Com01Err
+        Dim WW_RtnSQL As Com01Def.Com01Err
         Dim WW_SQLstr As String
         Dim WW_Ds As DataSet = Nothing
         Dim WW_Dr As DataRow
@@ -405,9 +405,9 @@ Public Module FK03Uri
             WW_SQLstr = MakeSqlRead(PI_DataNo, 0)
 
             WW_Ds = New DataSet
-            WW_RtnSQL = AppGlobals.gcnnMain.ExecuteAdapter(WW_SQLstr, WW_Ds, "")
+            WW_RtnSQL = FK01.gcnnMain.ExecuteAdapter(WW_SQLstr, WW_Ds, "")
             If CInt(WW_RtnSQL) <> 0 Then
-                If WW_RtnSQL = CommonDefs.Com01Err.Inv Then
+                If WW_RtnSQL = Com01Def.Com01Err.Inv Then
                     WW_rtn = 15 '既に削除されている
 
                     Exit Try
@@ -469,7 +469,7 @@ Public Module FK03Uri
         ' Same return codes as GetOneDenpyoWithLog. A query with no matching rows still
         ' returns 0, with an empty list.
         Dim WW_rtn As Integer = -255
-        Dim WW_RtnSQL As CommonDefs.Com01Err
+        Dim WW_RtnSQL As Com01Def.Com01Err
         Dim WW_SQLstr As String
         Dim WW_Ds As DataSet = Nothing
         Dim WW_Dt As DataTable
@@ -493,9 +493,9 @@ Public Module FK03Uri
             WW_SQLstr = MakeSqlRead(0, PI_DenNo)
 
             WW_Ds = New DataSet
-            WW_RtnSQL = AppGlobals.gcnnMain.ExecuteAdapter(WW_SQLstr, WW_Ds, "")
+            WW_RtnSQL = FK01.gcnnMain.ExecuteAdapter(WW_SQLstr, WW_Ds, "")
             If CInt(WW_RtnSQL) <> 0 Then
-                If WW_RtnSQL = CommonDefs.Com01Err.Inv Then
+                If WW_RtnSQL = Com01Def.Com01Err.Inv Then
                     WW_rtn = 15 '既に削除されている
 
                     Exit Try
@@ -645,7 +645,7 @@ Public Module FK03Uri
             WW_SQLstr &= " UH.DEN_NO = " & PI_DenNo & " AND "
         End If
         ' Single quotes in the company code are doubled so the literal stays intact.
-        WW_SQLstr &= " UH.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' "
+        WW_SQLstr &= " UH.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
         WW_SQLstr &= ")"
         WW_SQLstr &= " UNION ALL "
         WW_SQLstr &= "(" '履歴データ
@@ -731,7 +731,7 @@ Public Module FK03Uri
         ' Only history rows with LOG_FL 4 are returned; no other history kind appears in
         ' either read.
         WW_SQLstr &= " UHL.LOG_FL = " & 4 & " AND "
-        WW_SQLstr &= " UHL.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' "
+        WW_SQLstr &= " UHL.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
         WW_SQLstr &= ")"
         WW_SQLstr &= " ) AS UHA "
         WW_SQLstr &= "ORDER BY "
@@ -773,8 +773,8 @@ Public Module FK03Uri
         PO_Struct.MAISUU = CInt(PI_dr("MAISUU")) '枚数
         PO_Struct.GOTANTOU = CStr(PI_dr("GOTANTOU")).Trim '御担当
         ' The integer is cast to the enum without checking it against the defined members.
-        PO_Struct.GENKAKE_FL = CType(CInt(PI_dr("GENKAKE_FL")), FormDefinitions.genmGenKakeFl) '現掛区分
-        PO_Struct.TAX_PROC_FL = CType(CInt(PI_dr("TAX_PROC_FL")), FormDefinitions.genmTaxProcFl) '消費税処理区分
+        PO_Struct.GENKAKE_FL = CType(CInt(PI_dr("GENKAKE_FL")), FKDef.genmGenKakeFl) '現掛区分
+        PO_Struct.TAX_PROC_FL = CType(CInt(PI_dr("TAX_PROC_FL")), FKDef.genmTaxProcFl) '消費税処理区分
         PO_Struct.JDATA_NO = CInt(PI_dr("JDATA_NO")) '受注データNo.
         PO_Struct.JYU_NO = CStr(PI_dr("JYU_NO")).Trim '受注No.
         PO_Struct.TOKSK_TNO = CStr(PI_dr("TOKSK_TNO")).Trim '取引先担当者
@@ -791,7 +791,7 @@ Public Module FK03Uri
         PO_Struct.ADR2 = CStr(PI_dr("ADR2")).Trim '住所２
         PO_Struct.TELNO = CStr(PI_dr("TELNO")).Trim '電話番号
         PO_Struct.SIME_YMD = CStr(PI_dr("SIME_YMD")).Trim '締処理年月日
-        PO_Struct.KEIJO_FL = CType(CInt(PI_dr("KEIJO_FL")), FormDefinitions.genmKeijoFl) '計上済区分
+        PO_Struct.KEIJO_FL = CType(CInt(PI_dr("KEIJO_FL")), FKDef.genmKeijoFl) '計上済区分
         PO_Struct.TEKI_CD = CStr(PI_dr("TEKI_CD")).Trim '摘要コード
         PO_Struct.TEKI_NM1 = CStr(PI_dr("TEKI_NM1")).Trim '摘要名１
         PO_Struct.TEKI_NM2 = CStr(PI_dr("TEKI_NM2")).Trim '摘要名２
@@ -800,7 +800,7 @@ Public Module FK03Uri
         PO_Struct.DEN_FL = CInt(PI_dr("DEN_FL")) '伝票発行
         PO_Struct.OKURI_FL = CInt(PI_dr("OKURI_FL")) '送り状発行
         PO_Struct.RABEL_FL = CInt(PI_dr("RABEL_FL")) 'ラベル発行
-        PO_Struct.TENSO_FL = CType(CInt(PI_dr("TENSO_FL")), FormDefinitions.genmTensoFl) '転送処理区分
+        PO_Struct.TENSO_FL = CType(CInt(PI_dr("TENSO_FL")), FKDef.genmTensoFl) '転送処理区分
         PO_Struct.SEIQ_FL = CInt(PI_dr("SEIQ_FL")) '請求発行済区分
         ' Fixed invariant format of 19 characters, independent of the user's culture. Because
         ' the format is zero-padded and year-first, these texts compare and sort the same as
@@ -810,7 +810,7 @@ Public Module FK03Uri
         PO_Struct.CHG_YMD = CDate(PI_dr("CHG_YMD")).ToString("yyyy/MM/dd HH:mm:ss", Globalization.DateTimeFormatInfo.InvariantInfo) '更新年月日時刻
         PO_Struct.INPMAN = CStr(PI_dr("INPMAN")).Trim ' 入力者
         PO_Struct.CNTER = CInt(PI_dr("CNTER")) 'カウンタ
-        PO_Struct.LOG_FL = CType(CInt(PI_dr("LOG_FL")), FormDefinitions.genmLogKbn) 'ログ区分
+        PO_Struct.LOG_FL = CType(CInt(PI_dr("LOG_FL")), FKDef.genmLogKbn) 'ログ区分
         'ファイルから読み込んで設定する項目
         PO_Struct.TIKU_NM = CStr(PI_dr("TIKU_NM")).Trim
         PO_Struct.TOKSK_RM = CStr(PI_dr("TOKSK_RM")).Trim

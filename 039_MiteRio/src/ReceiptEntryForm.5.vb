@@ -526,7 +526,7 @@ EndPoint:
         ' with PO_ErrMsg set.
         Dim nRtn As Integer = -255
         Dim cnt As Integer
-        Dim comRtn As CommonDefs.Com01Err
+        Dim comRtn As Com01Def.Com01Err
         Dim sbSQL As New StringBuilder
         Dim dsLst As DataSet = Nothing
         Dim oneHd As SlipHeader = Nothing
@@ -583,7 +583,7 @@ EndPoint:
             dsLst = New DataSet()
             comRtn = AppGlobals.gcnnMain.ExecuteAdapter(sbSQL.ToString, dsLst, "")
             If (comRtn <> 0) Then
-                If (comRtn = CommonDefs.Com01Err.Inv) Then
+                If (comRtn = Com01Def.Com01Err.Inv) Then
                     nRtn = 15
                 Else
                     PO_ErrMsg = "売上履歴データヘッダの読み込みに失敗しました。"
@@ -643,7 +643,7 @@ EndPoint:
         ' Same return values as the header read: 0, 15 for Inv, otherwise -255.
         Dim nRtn As Integer = -255
         Dim cnt As Integer
-        Dim comRtn As CommonDefs.Com01Err
+        Dim comRtn As Com01Def.Com01Err
         Dim sbSQL As New StringBuilder
         Dim dsLst As DataSet = Nothing
         Dim oneBd As DetailRow = Nothing
@@ -706,7 +706,7 @@ EndPoint:
             dsLst = New DataSet()
             comRtn = AppGlobals.gcnnMain.ExecuteAdapter(sbSQL.ToString, dsLst, "")
             If (comRtn <> 0) Then
-                If (comRtn = CommonDefs.Com01Err.Inv) Then
+                If (comRtn = Com01Def.Com01Err.Inv) Then
                     nRtn = 15
                 Else
                     PO_ErrMsg = "売上履歴データボディの読み込みに失敗しました。"

@@ -25,7 +25,7 @@ Partial Public Class ReceiptEntryForm
         ' full path reaches 0.
         Read_D11_URI_HD = -255
 
-        Dim iRcd As CommonDefs.Com01Err
+        Dim iRcd As Com01Def.Com01Err
         Dim strSQL As New System.Text.StringBuilder
         Dim dsTbl As DataSet = Nothing
 
@@ -73,7 +73,7 @@ Partial Public Class ReceiptEntryForm
             If iRcd <> 0 Then
                 ' A missing record returns 15 with no message, unlike other read errors, which
                 ' leave -255 and set a message.
-                If iRcd = CommonDefs.Com01Err.Inv Then
+                If iRcd = Com01Def.Com01Err.Inv Then
                     Read_D11_URI_HD = 15   'レコード見つからない
                     Exit Function
                 End If
@@ -125,7 +125,7 @@ Partial Public Class ReceiptEntryForm
         ' no record was found.
         Read_D12_URI_BD = -255
 
-        Dim iRcd As CommonDefs.Com01Err
+        Dim iRcd As Com01Def.Com01Err
         Dim strSQL As New System.Text.StringBuilder
         Dim dsTbl As DataSet = Nothing
         Dim OneBd As New DetailRow
@@ -179,7 +179,7 @@ Partial Public Class ReceiptEntryForm
             If iRcd <> 0 Then
                 ' A missing record returns 15 with no message, unlike other read errors, which
                 ' leave -255 and set a message.
-                If iRcd = CommonDefs.Com01Err.Inv Then
+                If iRcd = Com01Def.Com01Err.Inv Then
                     Read_D12_URI_BD = 15   'レコード見つからない
                     Exit Function
                 End If

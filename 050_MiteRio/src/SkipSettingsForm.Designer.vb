@@ -1,6 +1,6 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class SkipSettingsForm
-    Inherits FormBase
+    Inherits FRM_COM01_001
 
     'Form は dispose をオーバーライドしてコンポーネントリストをクリーンアップします。
     <System.Diagnostics.DebuggerNonUserCode()> _

@@ -2,7 +2,7 @@ Option Explicit On
 Option Strict On
 
 Public Class SkipSettingsForm
-    Inherits FormBase
+    Inherits FRM_COM01_001
 #Region "変数定義"
 
     '***************************************** 
@@ -226,24 +226,24 @@ Public Class SkipSettingsForm
             Select Case PI_Mode
                 Case MyMode.InitErr
                     Me.pnl1.Visible = False
-                    Call SyoriBtnChg(SyoriBtnIdxCom.F5, FormBase.SyoriBtnState.OutOfUse)
-                    Call SyoriBtnChg(SyoriBtnIdxCom.F6, FormBase.SyoriBtnState.OutOfUse)
-                    Call SyoriBtnChg(SyoriBtnIdxCom.F7, FormBase.SyoriBtnState.OutOfUse)
-                    Call SyoriBtnChg(SyoriBtnIdxCom.F8, FormBase.SyoriBtnState.OutOfUse)
-                    Call SyoriBtnChg(SyoriBtnIdxCom.F9, FormBase.SyoriBtnState.OutOfUse)
-                    Call SyoriBtnChg(SyoriBtnIdxCom.F10, FormBase.SyoriBtnState.OutOfUse)
-                    Call SyoriBtnChg(SyoriBtnIdxCom.F11, FormBase.SyoriBtnState.OutOfUse)
+                    Call SyoriBtnChg(SyoriBtnIdxCom.F5, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    Call SyoriBtnChg(SyoriBtnIdxCom.F6, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    Call SyoriBtnChg(SyoriBtnIdxCom.F7, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    Call SyoriBtnChg(SyoriBtnIdxCom.F8, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    Call SyoriBtnChg(SyoriBtnIdxCom.F9, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    Call SyoriBtnChg(SyoriBtnIdxCom.F10, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    Call SyoriBtnChg(SyoriBtnIdxCom.F11, FRM_COM01_001.SyoriBtnState.OutOfUse)
 
                 Case MyMode.Init
 
                     Me.pnl1.Visible = True
-                    Call SyoriBtnChg(SyoriBtnIdxCom.F5, FormBase.SyoriBtnState.CanUse)
-                    Call SyoriBtnChg(SyoriBtnIdxCom.F6, FormBase.SyoriBtnState.CanUse)
-                    Call SyoriBtnChg(SyoriBtnIdxCom.F7, FormBase.SyoriBtnState.OutOfUse)
-                    Call SyoriBtnChg(SyoriBtnIdxCom.F8, FormBase.SyoriBtnState.OutOfUse)
-                    Call SyoriBtnChg(SyoriBtnIdxCom.F9, FormBase.SyoriBtnState.OutOfUse)
-                    Call SyoriBtnChg(SyoriBtnIdxCom.F10, FormBase.SyoriBtnState.OutOfUse)
-                    Call SyoriBtnChg(SyoriBtnIdxCom.F11, FormBase.SyoriBtnState.OutOfUse)
+                    Call SyoriBtnChg(SyoriBtnIdxCom.F5, FRM_COM01_001.SyoriBtnState.CanUse)
+                    Call SyoriBtnChg(SyoriBtnIdxCom.F6, FRM_COM01_001.SyoriBtnState.CanUse)
+                    Call SyoriBtnChg(SyoriBtnIdxCom.F7, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    Call SyoriBtnChg(SyoriBtnIdxCom.F8, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    Call SyoriBtnChg(SyoriBtnIdxCom.F9, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    Call SyoriBtnChg(SyoriBtnIdxCom.F10, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    Call SyoriBtnChg(SyoriBtnIdxCom.F11, FRM_COM01_001.SyoriBtnState.OutOfUse)
 
                     ActiveControl = lstView
 
@@ -684,7 +684,7 @@ Public Class SkipSettingsForm
                                                                                                                         , radBunruiSha.KeyDown, radBunruiJyu.KeyDown _
                                                                                                                         , radBunruiNsk.KeyDown, radBunruiNyk.KeyDown _
                                                                                                                         , radBunruiMit.KeyDown, radBunruiUri.KeyDown _
-                                                                                                                        , radBunruiPrd.KeyDown
+                                                                                                                        , radBunruiPrd.KeyDown, radBunruiCut.KeyDown, radBunruiMac.KeyDown
 
         Dim PO_ErrMsg As String = ""
 

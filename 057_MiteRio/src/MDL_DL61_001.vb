@@ -485,7 +485,7 @@ Module MDL_DL61_001
             'トランザクション開始
             errRet = gcnnMain.BeginTrans
 
-            If errRet <> Com01Def.Com01Err.Scc Then
+            If errRet <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
 
                 Exit Try
@@ -510,7 +510,7 @@ Module MDL_DL61_001
                     PO_ErrMsg = "他の端末または他の処理で処理中のため更新できません（生産データNo= " & strDataNo & "）"
 
                     Exit Try
-                ElseIf errRet <> Com01Def.Com01Err.Scc Then
+                ElseIf errRet <> Com01Def.Com01Err.Ok Then
                     If errRet = Com01Def.Com01Err.Inv Then
                         PO_ErrMsg = "他の端末または他の処理により削除されています（生産データNo= " & strDataNo & "）"
                         Exit Try
@@ -528,7 +528,7 @@ Module MDL_DL61_001
                     Dim intRet As Integer = 0
                     errRet = gcnnMain.RunSql(strSql.ToString, intRet)
 
-                    If errRet <> Com01Def.Com01Err.Scc Then
+                    If errRet <> Com01Def.Com01Err.Ok Then
                         PO_ErrMsg = "生産指示書発行フラグの更新に失敗しました"
                         Exit Try
                     End If

@@ -198,7 +198,7 @@ Partial Public Class CLS_D21_Htu
                               & vbCrLf & "(発注履歴データヘッダ　" _
                               & "データNo[" & PI_HDataNo & "]　" _
                               & "更新日時[" & PI_MntYmd & "])"
-                Case Com01Def.Com01Err.Suc
+                Case Com01Def.Com01Err.Ok
                     Insert_DR21_HTU_HD_LOG = 0
 
                 Case Else
@@ -394,7 +394,7 @@ Partial Public Class CLS_D21_Htu
                               & "データNo[" & PI_HDataNo & "]　" _
                               & "明細SEQ[全て]　" _
                               & "更新日時[" & PI_MntYmd & "])"
-                Case Com01Def.Com01Err.Suc
+                Case Com01Def.Com01Err.Ok
                     Insert_DR22_HTU_BD_LOG_All = 0
 
                 Case Else
@@ -457,7 +457,7 @@ Partial Public Class CLS_D21_Htu
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" _
                               & vbCrLf & "(直送先マスタ　" _
                               & "直送先コード[" & PI_ChokusoCd & "])"
-                Case Com01Def.Com01Err.Suc
+                Case Com01Def.Com01Err.Ok
                     Update_M34_CHOKUSOSAKI = 0
 
                 Case Else
@@ -521,7 +521,7 @@ Partial Public Class CLS_D21_Htu
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" _
                               & vbCrLf & "(有効在庫テーブル　" _
                               & "データNo[" & PI_HDataNo & "])"
-                Case Com01Def.Com01Err.Suc
+                Case Com01Def.Com01Err.Ok
                     Delete_R32_YUKO_SOUKO_HIN = 0
 
                 Case Else
@@ -649,7 +649,7 @@ Partial Public Class CLS_D21_Htu
                     PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" _
                               & vbCrLf & "(有効在庫テーブル　" _
                               & "発注データNo[" & PI_HDataNo & "])"
-                Case Com01Def.Com01Err.Suc
+                Case Com01Def.Com01Err.Ok
                     Insert_R32_YUKO_SOUKO_HIN = 0
 
                 Case Else
@@ -723,7 +723,7 @@ Partial Public Class CLS_D21_Htu
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" _
                               & vbCrLf & "(有効在庫テーブル　" _
                               & "データNo[" & PI_HDataNo & "])"
-                Case Com01Def.Com01Err.Suc
+                Case Com01Def.Com01Err.Ok
                     Update_R32_YUKO_SOUKO_HIN = 0
 
                 Case Else

@@ -65,7 +65,7 @@ Partial Public Class CLS_D21_Htu
             ' a message.
             If iCom01Err = Com01Def.Com01Err.Inv Then
                 Return 15
-            ElseIf iCom01Err <> Com01Def.Com01Err.Succ Then
+            ElseIf iCom01Err <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "発注データの読み込みに失敗しました。"
                 Exit Function
             End If
@@ -138,7 +138,7 @@ Partial Public Class CLS_D21_Htu
 
             If iCom01Err = Com01Def.Com01Err.Inv Then
                 Return 15
-            ElseIf iCom01Err <> Com01Def.Com01Err.Succ Then
+            ElseIf iCom01Err <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "発注データの読み込みに失敗しました。"
                 Exit Function
             End If

@@ -47,7 +47,7 @@ Partial Public Class CLS_D31_Sir
             Sql.Append(" KAISYA_CD = '" & gstrKaiCd & "' ")
 
             Select Case m_Com01.RunSql(Sql.ToString, reccnt)
-                Case Com01Err.No_Err
+                Case Com01Err.Ok
                     '処理なし
                 Case Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf &
@@ -98,7 +98,7 @@ Partial Public Class CLS_D31_Sir
             Sql.Append(" KAISYA_CD = '" & PI_KaisyaCd & "' ")
 
             Select Case m_Com01.RunSql(Sql.ToString, reccnt)
-                Case Com01Err.No_Err
+                Case Com01Err.Ok
                     If reccnt = 0 Then
                         PO_ErrMsg = "更新データがありませんでした。" & vbCrLf &
                                     "(売上データヘッダ　データNo[" & PI_DataNo & "])"
@@ -160,7 +160,7 @@ Partial Public Class CLS_D31_Sir
             Sql.Append(" KAISYA_CD = '" & PI_KaisyaCd & "' ")
 
             Select Case m_Com01.RunSql(Sql.ToString, reccnt)
-                Case Com01Err.No_Err
+                Case Com01Err.Ok
                     '処理なし
                 Case Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf &
@@ -354,7 +354,7 @@ Partial Public Class CLS_D31_Sir
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbCrLf &
                                 "(仕入データヘッダ　データNo[" & PI_HdStruct.DATA_NO & "])"
                     Exit Function
-                Case Com01Err.No_Err
+                Case Com01Err.Ok
                     Exit Select
                 Case Else
                     PO_ErrMsg = "仕入データヘッダの追加に失敗しました。" & vbCrLf &
@@ -479,7 +479,7 @@ Partial Public Class CLS_D31_Sir
             intRtn = m_Com01.RunSql(Sql.ToString, intCnt)
 
             Select Case intRtn
-                Case Com01Err.No_Err
+                Case Com01Err.Ok
                     If intCnt = 0 Then
                         PO_ErrMsg = "更新データがありませんでした。" & vbCrLf &
                                     "(仕入データヘッダ　データNo[" & PI_HdStruct.DATA_NO & "])"
@@ -536,7 +536,7 @@ Partial Public Class CLS_D31_Sir
             Sql += " KAISYA_CD = '" & PI_KaisyaCd & "' "
 
             Select Case m_Com01.RunSql(Sql, reccnt)
-                Case Com01Err.No_Err
+                Case Com01Err.Ok
                     '処理なし
                 Case Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf &

@@ -197,7 +197,7 @@ Partial Public Class CLS_D31_Sir
                 Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" _
                                     & vbCrLf & "(仕入データボディ　データNo[" & CStr(PI_DataNo) & "]　明細SEQ[" & CStr(PI_BdStruct.MEI_SEQ) & "])"
-                Case Com01Def.Com01Err.Normal
+                Case Com01Def.Com01Err.Ok
                     Insert_D32_SIR_BD = 0
                 Case Else
                     PO_ErrMsg = "仕入データボディの追加に失敗しました。" _
@@ -320,7 +320,7 @@ Partial Public Class CLS_D31_Sir
                 Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" _
                         & vbCrLf & "(仕入データボディ　データNo[" & CStr(PI_DataNo) & "]　明細SEQ[" & CStr(PI_BdStruct.MEI_SEQ) & "])"
-                Case Com01Def.Com01Err.Normal
+                Case Com01Def.Com01Err.Ok
                     ' A Normal result that touched no row means no line matched the company, data
                     ' number and detail sequence. This is reported as a failure (-255), not as
                     ' success.
@@ -389,7 +389,7 @@ Partial Public Class CLS_D31_Sir
                     End If
                 ' The delete counts as success even when no row matched. Unlike the update, the
                 ' row count is not checked here.
-                Case Com01Def.Com01Err.Normal
+                Case Com01Def.Com01Err.Ok
                     Delete_D32_SIR_BD = 0
                 Case Else
                     PO_ErrMsg = "仕入データボディの更新に失敗しました。"

@@ -65,7 +65,7 @@ Partial Public Class CLS_D31_Sir
                                 vbNewLine & "(仕入先別商品単価マスタ　仕入先コード[" & PI_EndTnk.SIRSK_CD & "]　商品コード[" & PI_EndTnk.HIN_CD & "]　単価区分[" & PI_EndTnk.TANKA_KBN & "])"
                     GoTo PROC_ERR
                 ' NoErr falls through to the success value below.
-                Case Com01Def.Com01Err.NoErr
+                Case Com01Def.Com01Err.Ok
                 Case Else
                     PO_ErrMsg = "仕入先別商品単価マスタの追加に失敗しました。" & _
                                 vbNewLine & "(仕入先別商品単価マスタ　仕入先コード[" & PI_EndTnk.SIRSK_CD & "]　商品コード[" & PI_EndTnk.HIN_CD & "]　単価区分[" & PI_EndTnk.TANKA_KBN & "])"
@@ -236,7 +236,7 @@ PROC_ERR:
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & _
                                 vbNewLine & "(仕入先仕入支払累計　仕入データNo[" & CStr(PI_DataNo) & "])"
                     GoTo PROC_ERR
-                Case Com01Def.Com01Err.NoErr
+                Case Com01Def.Com01Err.Ok
                 Case Else
                     PO_ErrMsg = "仕入先仕入支払累計の追加に失敗しました。" & _
                                 vbNewLine & "(仕入先仕入支払累計　仕入データNo[" & CStr(PI_DataNo) & "])"
@@ -301,7 +301,7 @@ PROC_ERR:
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。"
                     PO_ErrMsg = PO_ErrMsg & vbNewLine & "(仕入先仕入支払累計　仕入データNo[" & CStr(PI_DataNo) & "])"
                     GoTo PROC_ERR
-                Case Com01Def.Com01Err.NoErr
+                Case Com01Def.Com01Err.Ok
                 Case Else
                     PO_ErrMsg = "仕入先仕入支払累計の更新に失敗しました。"
                     PO_ErrMsg = PO_ErrMsg & vbNewLine & "(仕入先仕入支払累計　仕入データNo[" & CStr(PI_DataNo) & "])"
@@ -416,7 +416,7 @@ PROC_ERR:
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & _
                                 vbNewLine & "(仕入先支払累計　仕入データNo[" & CStr(PI_DataNo) & "])"
                     GoTo PROC_ERR
-                Case Com01Def.Com01Err.NoErr
+                Case Com01Def.Com01Err.Ok
                 Case Else
                     PO_ErrMsg = "仕入先支払累計の追加に失敗しました。" & _
                                 vbNewLine & "(仕入先支払累計　仕入データNo[" & CStr(PI_DataNo) & "])"
@@ -475,7 +475,7 @@ PROC_ERR:
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。"
                     PO_ErrMsg = PO_ErrMsg & vbNewLine & "(仕入先支払累計　仕入データNo[" & CStr(PI_DataNo) & "])"
                     GoTo PROC_ERR
-                Case Com01Def.Com01Err.NoErr
+                Case Com01Def.Com01Err.Ok
                 Case Else
                     PO_ErrMsg = "仕入先支払累計の更新に失敗しました。"
                     PO_ErrMsg = PO_ErrMsg & vbNewLine & "(仕入先支払累計　仕入データNo[" & CStr(PI_DataNo) & "])"

@@ -167,7 +167,7 @@ Partial Public Class CLS_D31_Sir
                                 "仕入データNo[" & PI_DataNo & "]" & _
                                 ")"
                     Exit Function
-                Case Com01Def.Com01Err.Sucess
+                Case Com01Def.Com01Err.Ok
                 Case Else
                     PO_ErrMsg = "倉庫商品累計の追加に失敗しました。" & vbCrLf & _
                                 "(倉庫商品累計　" & _
@@ -213,7 +213,7 @@ Partial Public Class CLS_D31_Sir
             iRtn = m_Com01.RunSql(SqlStr, RecCount)
 
             Select Case iRtn
-                Case Com01Def.Com01Err.Sucess
+                Case Com01Def.Com01Err.Ok
                 Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。"
                     PO_ErrMsg = PO_ErrMsg & vbCrLf & "(倉庫商品累計　" & _
@@ -228,7 +228,7 @@ Partial Public Class CLS_D31_Sir
 
             ' Only the RunSql status decides the result. RecCount is not checked, so a delete that
             ' matches no rows still returns 0.
-            If iRtn <> Com01Def.Com01Err.Sucess Then
+            If iRtn <> Com01Def.Com01Err.Ok Then
                 Exit Function
             End If
 
@@ -340,7 +340,7 @@ Partial Public Class CLS_D31_Sir
                                 "仕入データNo[" & PI_DataNo & "]" & _
                                 ")"
                     Exit Function
-                Case Com01Def.Com01Err.Sucess
+                Case Com01Def.Com01Err.Ok
                 Case Else
                     PO_ErrMsg = "在庫管理テーブルの追加に失敗しました。" & vbCrLf & _
                                 "(Lot管理ﾃｰﾌﾞﾙ　" & _
@@ -383,7 +383,7 @@ Partial Public Class CLS_D31_Sir
             iRtn = m_Com01.RunSql(SbSQL.ToString, RecCount)
 
             Select Case iRtn
-                Case Com01Def.Com01Err.Sucess
+                Case Com01Def.Com01Err.Ok
                 Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。"
                     PO_ErrMsg = PO_ErrMsg & vbCrLf & "(Lot管理ﾃｰﾌﾞﾙ　" & _
@@ -396,7 +396,7 @@ Partial Public Class CLS_D31_Sir
                                 ")"
             End Select
 
-            If iRtn <> Com01Def.Com01Err.Sucess Then
+            If iRtn <> Com01Def.Com01Err.Ok Then
                 Exit Function
             End If
 
@@ -474,7 +474,7 @@ Partial Public Class CLS_D31_Sir
                                 "回収予定日[" & PI_Struct.KAISYU_YMD & "]" & _
                                 ")"
                     Exit Function
-                Case Com01Def.Com01Err.Sucess
+                Case Com01Def.Com01Err.Ok
                 Case Else
                     PO_ErrMsg = "決済予定データの追加に失敗しました。" & vbCrLf & _
                                 "(決済予定データ　" & _
@@ -523,7 +523,7 @@ Partial Public Class CLS_D31_Sir
             iRtn = m_Com01.RunSql(SqlStr, RecCount)
 
             Select Case iRtn
-                Case Com01Def.Com01Err.Sucess
+                Case Com01Def.Com01Err.Ok
                 Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf & _
                                 "(決済予定データ　" & _
@@ -538,7 +538,7 @@ Partial Public Class CLS_D31_Sir
                                 ")"
             End Select
 
-            If iRtn <> Com01Def.Com01Err.Sucess Then
+            If iRtn <> Com01Def.Com01Err.Ok Then
                 Exit Function
             End If
 
@@ -572,7 +572,7 @@ Partial Public Class CLS_D31_Sir
             iRtn = m_Com01.RunSql(SqlStr, RecCount)
 
             Select Case iRtn
-                Case Com01Def.Com01Err.Sucess
+                Case Com01Def.Com01Err.Ok
                 Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf & _
                                 "(決済予定データ　" & _
@@ -585,7 +585,7 @@ Partial Public Class CLS_D31_Sir
                                 ")"
             End Select
 
-            If iRtn <> Com01Def.Com01Err.Sucess Then
+            If iRtn <> Com01Def.Com01Err.Ok Then
                 Exit Function
             End If
 
@@ -627,7 +627,7 @@ Partial Public Class CLS_D31_Sir
             iRtn = m_Com01.RunSql(SqlStr, RecCount)
 
             Select Case iRtn
-                Case Com01Def.Com01Err.Sucess
+                Case Com01Def.Com01Err.Ok
                 Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf & _
                                 "(直送先マスタ　" & _
@@ -640,7 +640,7 @@ Partial Public Class CLS_D31_Sir
                                 ")"
             End Select
 
-            If iRtn <> Com01Def.Com01Err.Sucess Then
+            If iRtn <> Com01Def.Com01Err.Ok Then
                 Exit Function
             End If
 

@@ -307,7 +307,7 @@ Module MDL_C22_007
 
             '■入金データ登録
             'トランザクションの開始
-            If FK01.gcnnMain.BeginTrans <> Com01Def.Com01Err.Suc Then
+            If FK01.gcnnMain.BeginTrans <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Try
             Else
@@ -1178,7 +1178,7 @@ NEXT_ROW:
             ' -255.
             Com01ErrPass = FK01.gcnnMain.ExecuteAdapter(sbSql.ToString, dsM80Kijitu, "")
             Select Case Com01ErrPass
-                Case Com01Def.Com01Err.Suc
+                Case Com01Def.Com01Err.Ok
 
                 Case Com01Def.Com01Err.Inv
                     RtnVal = 15
@@ -1347,7 +1347,7 @@ NEXT_ROW:
             End If
 
             'トランザクションの開始
-            If FK01.gcnnMain.BeginTrans <> Com01Def.Com01Err.Suc Then
+            If FK01.gcnnMain.BeginTrans <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Try
             Else

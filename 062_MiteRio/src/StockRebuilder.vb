@@ -51,7 +51,7 @@ Module StockRebuilder
             ' Work rows are rebuilt from nothing on each run. Only this company's rows are
             ' cleared, and every later step filters on the same KAISYA_CD.
             cSql.AppendLine("DELETE FROM WC30_ZAIKO WHERE KAISYA_CD ='" & gstrKaiCd & "' ")
-            If gcnnMain.RunSql(cSql.ToString(), iRecCnt) <> DatabaseDefinitions.Com01Err.Ok Then
+            If gcnnMain.RunSql(cSql.ToString(), iRecCnt) <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "在庫ワークの削除に失敗しました"
                 Exit Function
             End If
@@ -93,7 +93,7 @@ Module StockRebuilder
             Dim rtnDs As DataSet = New DataSet()
             intRtn = AppContext.gcnnMain.ExecuteAdapter(cSql.ToString(), rtnDs, "")
             Select Case intRtn
-                Case DatabaseDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     For iRowNo As Integer = 0 To rtnDs.Tables(0).Rows.Count - 1
                         ' The comparison is on text, which follows calendar order only while both
                         ' sides are digit strings of the same width. If no stored month is at or
@@ -107,7 +107,7 @@ Module StockRebuilder
                     Next
                 ' Inv is treated as having no average prices rather than as a failure:
                 ' MonthlyAvgYM is blanked and the run continues.
-                Case DatabaseDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     MonthlyAvgYM = ""
                 Case Else
                     PO_ErrMsg = "在庫単価テーブルの読み込みに失敗しました"
@@ -277,7 +277,7 @@ Module StockRebuilder
             cSql.AppendLine("M52.JUR_HSIR_TNK_NUKI ")
 
             Dim intRtn As Integer = gcnnMain.RunSql(cSql.ToString(), 0)
-            If intRtn <> DatabaseDefinitions.Com01Err.Ok Then
+            If intRtn <> Com01Def.Com01Err.Ok Then
 
                 PO_ErrMsg = "在庫ワークの作成に失敗しました"
                 Exit Function
@@ -352,7 +352,7 @@ Module StockRebuilder
             cSql.AppendLine("WK.KAISYA_CD = '" & gstrKaiCd & "' ")
 
             Dim intRtn As Integer = gcnnMain.RunSql(cSql.ToString(), 0)
-            If intRtn <> DatabaseDefinitions.Com01Err.Ok Then
+            If intRtn <> Com01Def.Com01Err.Ok Then
 
                 PO_ErrMsg = "在庫ワークの最終仕入日の更新に失敗しました。"
                 Exit Function
@@ -443,7 +443,7 @@ Module StockRebuilder
             cSql.AppendLine("WK.KAISYA_CD = '" & gstrKaiCd & "' ")
 
             Dim intRtn As Integer = gcnnMain.RunSql(cSql.ToString(), 0)
-            If intRtn <> DatabaseDefinitions.Com01Err.Ok Then
+            If intRtn <> Com01Def.Com01Err.Ok Then
 
                 PO_ErrMsg = "在庫ワークの最大仕入Noの更新に失敗しました。"
                 Exit Function
@@ -515,7 +515,7 @@ Module StockRebuilder
             cSql.AppendLine("WK.KAISYA_CD = '" & gstrKaiCd & "' ")
 
             Dim intRtn As Integer = gcnnMain.RunSql(cSql.ToString(), 0)
-            If intRtn <> DatabaseDefinitions.Com01Err.Ok Then
+            If intRtn <> Com01Def.Com01Err.Ok Then
 
                 PO_ErrMsg = "在庫ワークの最大仕入行Noの更新に失敗しました。"
                 Exit Function
@@ -591,7 +591,7 @@ Module StockRebuilder
             cSql.AppendLine(" WK.KAISYA_CD = '" & gstrKaiCd & "' ")
 
             Dim intRtn As Integer = gcnnMain.RunSql(cSql.ToString(), 0)
-            If intRtn <> DatabaseDefinitions.Com01Err.Ok Then
+            If intRtn <> Com01Def.Com01Err.Ok Then
 
                 PO_ErrMsg = "在庫ワークの最終仕入単価の更新に失敗しました。"
                 Exit Function
@@ -651,7 +651,7 @@ Module StockRebuilder
             cSql.AppendLine("WK.KAISYA_CD = '" & gstrKaiCd & "' ")
 
             Dim intRtn As Integer = gcnnMain.RunSql(cSql.ToString(), 0)
-            If intRtn <> DatabaseDefinitions.Com01Err.Ok Then
+            If intRtn <> Com01Def.Com01Err.Ok Then
 
                 PO_ErrMsg = "在庫ワークの月別総平均単価の更新に失敗しました。"
                 Exit Function
@@ -716,7 +716,7 @@ Module StockRebuilder
             cSql.AppendLine("KAISYA_CD = '" & gstrKaiCd & "' ")
 
             Dim intRtn As Integer = gcnnMain.RunSql(cSql.ToString(), 0)
-            If intRtn <> DatabaseDefinitions.Com01Err.Ok Then
+            If intRtn <> Com01Def.Com01Err.Ok Then
 
                 PO_ErrMsg = "在庫ワークの単価の更新に失敗しました。"
                 Exit Function
@@ -774,7 +774,7 @@ Module StockRebuilder
             cSql.AppendLine(" KAISYA_CD = '" & gstrKaiCd & "'")
 
             Dim intRtn As Integer = gcnnMain.RunSql(cSql.ToString(), 0)
-            If intRtn <> DatabaseDefinitions.Com01Err.Ok Then
+            If intRtn <> Com01Def.Com01Err.Ok Then
 
                 PO_ErrMsg = "在庫ワークの残高金額の更新に失敗しました。"
                 Exit Function
@@ -835,7 +835,7 @@ Module StockRebuilder
             iRtn = gcnnMain.ExecuteAdapter(cSql.ToString(), m_dsZaiko, "Normal")
             ' Only results below Ok count as failure here, unlike the <> Ok checks in the
             ' work-table steps.
-            If iRtn < DatabaseDefinitions.Com01Err.Ok Then
+            If iRtn < Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "通常商品の在庫集計に失敗しました"
                 Exit Function
             End If
@@ -938,7 +938,7 @@ Module StockRebuilder
 
             Dim iRtn As Integer
             iRtn = gcnnMain.ExecuteAdapter(cSql.ToString(), m_dsZaiko, "Lot")
-            If iRtn < DatabaseDefinitions.Com01Err.Ok Then
+            If iRtn < Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "LOT商品の在庫集計に失敗しました"
                 Exit Function
             End If
@@ -979,7 +979,7 @@ Module StockRebuilder
             ' them. Nothing in this module reverts this update if a later step fails.
             cSql.AppendLine("UPDATE C15_UNYO SET UNYO_VAL = '" & m_DelSetlYmd & "' WHERE UNYO_KEY LIKE 'ZAIKO_KAISI_YMD' AND KAISYA_CD ='" & gstrKaiCd & "'")
 
-            If gcnnMain.RunSql(cSql.ToString(), 0) <> DatabaseDefinitions.Com01Err.Ok Then
+            If gcnnMain.RunSql(cSql.ToString(), 0) <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "在庫開始日の更新に失敗しました"
                 Exit Function
             End If
@@ -1027,9 +1027,9 @@ Module StockRebuilder
             cSql.AppendLine("DELETE FROM R31_SOUKO_HIN WHERE DEN_BNR_CD = 0 AND DATA_NO = 0 AND DENKU_CD ='' AND " & " KAISYA_CD ='" & gstrKaiCd & "'")
 
             intRtn = gcnnMain.RunSql(cSql.ToString(), R31_iRecCnt)
-            If intRtn < DatabaseDefinitions.Com01Err.Ok Then
+            If intRtn < Com01Def.Com01Err.Ok Then
 
-                If intRtn = DatabaseDefinitions.Com01Err.LockErr Then
+                If intRtn = Com01Def.Com01Err.LockErr Then
                     PO_ErrMsg = "他端末または自端末で処理中のため、既存在庫登録データの削除に失敗しました。"
                 Else
                     PO_ErrMsg = "既存在庫登録データの削除に失敗しました。"
@@ -1121,10 +1121,10 @@ Module StockRebuilder
                 cSql.AppendLine(")")
 
                 intRtn = gcnnMain.RunSql(cSql.ToString(), 0)
-                If intRtn < DatabaseDefinitions.Com01Err.Ok Then
-                    If intRtn = DatabaseDefinitions.Com01Err.PrKeyErr Then
+                If intRtn < Com01Def.Com01Err.Ok Then
+                    If intRtn = Com01Def.Com01Err.PrKeyErr Then
                         PO_ErrMsg = "他の端末または他の処理で同じ主キーをもつデータが登録されたため登録できませんでした。"
-                    ElseIf intRtn = DatabaseDefinitions.Com01Err.LockErr Then
+                    ElseIf intRtn = Com01Def.Com01Err.LockErr Then
                         PO_ErrMsg = "他の端末または他の処理で処理中のため、追加処理ができませんでした。"
                     Else
                         PO_ErrMsg = "在庫登録データの追加に失敗しました。"
@@ -1242,10 +1242,10 @@ Module StockRebuilder
                 cSql.AppendLine(")")
 
                 intRtn = gcnnMain.RunSql(cSql.ToString(), 0)
-                If intRtn < DatabaseDefinitions.Com01Err.Ok Then
-                    If intRtn = DatabaseDefinitions.Com01Err.PrKeyErr Then
+                If intRtn < Com01Def.Com01Err.Ok Then
+                    If intRtn = Com01Def.Com01Err.PrKeyErr Then
                         PO_ErrMsg = "他の端末または他の処理で同じ主キーをもつデータが登録されたため登録できませんでした。"
-                    ElseIf intRtn = DatabaseDefinitions.Com01Err.LockErr Then
+                    ElseIf intRtn = Com01Def.Com01Err.LockErr Then
                         PO_ErrMsg = "他の端末または他の処理で処理中のため、追加処理ができませんでした。"
                     Else
                         PO_ErrMsg = "在庫登録データの追加に失敗しました。"
@@ -1362,7 +1362,7 @@ Module StockRebuilder
                 cSql.AppendLine("WHERE  ")
                 cSql.AppendLine("M52.KAISYA_CD='" & gstrKaiCd & "' ")
                 Dim intRtn As Integer = gcnnMain.RunSql(cSql.ToString(), 0)
-                If intRtn <> DatabaseDefinitions.Com01Err.Ok Then
+                If intRtn <> Com01Def.Com01Err.Ok Then
 
                     PO_ErrMsg = "標準仕入単価の更新に失敗しました"
                     Exit Function

@@ -467,7 +467,7 @@ Module VoucherDeleter
         Dim udtCut As DisconnectionRecord.gtypCut = Nothing
         Dim lstJyuMeiSeq As New List(Of Integer)
         Dim lstJyuMeiSeqSsu As New List(Of Integer)
-        Dim rtn As DatabaseDefinitions.Com01Err
+        Dim rtn As Com01Def.Com01Err
 
         Dim ds As DataSet = Nothing
 
@@ -514,7 +514,7 @@ Module VoucherDeleter
             Select Case rtn
                 ' Inv is handled like Ok, so that result is not an error. Only other results stop
                 ' with the fetch message.
-                Case DatabaseDefinitions.Com01Err.Ok, DatabaseDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv
                     For i As Integer = 0 To ds.Tables(0).Rows.Count - 1
                         ' Both lists are filled per cut record, so they are emptied first.
                         ' Otherwise one record's sequences would be carried into the next order.
@@ -583,7 +583,7 @@ Module VoucherDeleter
             "R12_SEIQ",
             "D16_URI_KESI"}
         Dim strSQL As New System.Text.StringBuilder()
-        Dim rtn As DatabaseDefinitions.Com01Err
+        Dim rtn As Com01Def.Com01Err
 
         Dim ds As DataSet = Nothing
 
@@ -636,7 +636,7 @@ Module VoucherDeleter
             rtn = gcnnMain.ExecuteAdapter(strSQL.ToString, ds, "")
             Select Case rtn
                 ' As in DelCUTData, Inv is treated like Ok and does not stop the purge.
-                Case DatabaseDefinitions.Com01Err.Ok, DatabaseDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv
                     For i As Integer = 0 To ds.Tables(0).Rows.Count - 1
                         ' The search conditions live on m_clsNyk and persist between rows, so they
                         ' are reset before each receipt's number is set.

@@ -47,7 +47,7 @@ namespace MiteRio
 				dsTable = new DataSet();
 				comErr = gcnnMain.ExecuteAdapter(sSql, ref dsTable, "");
 
-				if (comErr != Com01Def.Com01Err.Nor)
+				if (comErr != Com01Def.Com01Err.Ok)
 				{
 					// Inv is treated as a normal exit with nothing to skip, so no message is set
 					// and no control is changed.

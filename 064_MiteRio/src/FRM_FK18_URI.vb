@@ -742,7 +742,7 @@ Public Class FRM_FK18_URI
         Dim wkSql As New System.Text.StringBuilder
         Dim da As DataSet = Nothing
         Dim dRow As DataRow
-        Dim rc As DbResultDefs.Com01Err
+        Dim rc As Com01Def.Com01Err
 
         Try
             'パラメータ初期化
@@ -773,8 +773,8 @@ Public Class FRM_FK18_URI
 
             ' Inv is reported as 15 with no message, so the caller can stop without an error box.
             ' Any other failure returns -255 with a message.
-            If rc <> DbResultDefs.Com01Err.Ok Then
-                If rc = DbResultDefs.Com01Err.Inv Then
+            If rc <> Com01Def.Com01Err.Ok Then
+                If rc = Com01Def.Com01Err.Inv Then
                     '指定された得意先コードが無効な場合
                     GetTokskNm = 15
                     Exit Function
@@ -825,7 +825,7 @@ Public Class FRM_FK18_URI
         Dim wkSql As New System.Text.StringBuilder
         Dim da As DataSet = Nothing
         Dim dRow As DataRow
-        Dim rc As DbResultDefs.Com01Err
+        Dim rc As Com01Def.Com01Err
 
         Try
             'パラメータ初期化
@@ -853,8 +853,8 @@ Public Class FRM_FK18_URI
             rc = gcnnMain.ExecuteAdapter(wkSql.ToString, da, "")
 
             ' Same result codes as GetTokskNm.
-            If rc <> DbResultDefs.Com01Err.Ok Then
-                If rc = DbResultDefs.Com01Err.Inv Then
+            If rc <> Com01Def.Com01Err.Ok Then
+                If rc = Com01Def.Com01Err.Inv Then
                     '商品コードが無効な場合
                     GetHinNm = 15
                     Exit Function
@@ -1660,17 +1660,17 @@ Exit_Function:
         ' SearchData prepared.
         Try
             ' Stays Err if an exception is thrown before a result is known.
-            e.Result = DbResultDefs.Com01Err.Err
+            e.Result = Com01Def.Com01Err.Err
             m_sBgErrMsg = ""
 
             Select Case gcnnMain.ExecuteAdapter(m_sSql, m_ds, "")
-                Case DbResultDefs.Com01Err.Ok
-                    e.Result = DbResultDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
+                    e.Result = Com01Def.Com01Err.Ok
 
                 ' Inv is passed on as its own code. RunWorkerCompleted treats only a result equal
                 ' to -255 as a failure.
-                Case DbResultDefs.Com01Err.Inv
-                    e.Result = DbResultDefs.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
+                    e.Result = Com01Def.Com01Err.Inv
 
                 Case Else
                     m_sBgErrMsg = "データの読み込みに失敗しました。"

@@ -273,7 +273,7 @@ Public Module InventoryCalculator
         Dim SB As New System.Text.StringBuilder
         GetZaikoData = -255
 
-        Dim rtn As DbResultDefs.Com01Err
+        Dim rtn As Com01Def.Com01Err
         Dim wk_ds As New DataSet
 
         Try
@@ -991,11 +991,11 @@ Public Module InventoryCalculator
             ' Ok hands the filled DataSet back through PO_ds. Inv returns 15 with no message
             ' and leaves PO_ds untouched. Any other result returns -255 with a message.
             Select Case rtn
-                Case DbResultDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     ' PO_ds and wk_ds now refer to the same instance, and setting wk_ds to
                     ' Nothing in Finally does not clear PO_ds.
                     PO_ds = wk_ds
-                Case DbResultDefs.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     GetZaikoData = 15
                     Exit Function
                 Case Else
@@ -1042,7 +1042,7 @@ Public Module InventoryCalculator
         Dim SB As New System.Text.StringBuilder
         GetSaiteiSaidaiZaiko = -255
 
-        Dim rtn As DbResultDefs.Com01Err
+        Dim rtn As Com01Def.Com01Err
         Dim wk_ds As New DataSet
 
         Try
@@ -1069,7 +1069,7 @@ Public Module InventoryCalculator
             rtn = gcnnMain.ExecuteAdapter(SB.ToString(), wk_ds, "")
 
             Select Case rtn
-                Case DbResultDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     ' Only the first row is read. If the adapter reports Ok with no rows,
                     ' Rows(0) throws and the catch returns -255 with the exception text. CDec
                     ' also throws on DBNull in these columns.
@@ -1079,7 +1079,7 @@ Public Module InventoryCalculator
                         PO_M53_INFO.SAIDAI_INSU = CDec(.Item("SAIDAI_ZAI_SUR"))
                         PO_M53_INFO.SAIDAI_JUR = CDec(.Item("SAIDAI_ZAI_JUR"))
                     End With
-                Case DbResultDefs.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     GetSaiteiSaidaiZaiko = 15
                     Exit Function
                 ' Other adapter results return -255 with PO_ErrMsg left empty.

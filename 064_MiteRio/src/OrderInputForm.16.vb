@@ -541,7 +541,7 @@ ExitProc:
     Private Function CalcSyukkaSurByJMeiSeq(ByRef PO_ErrMsg As String) As Integer
 
         Dim intIdx As Integer
-        Dim iRet As DbResultDefs.Com01Err
+        Dim iRet As Com01Def.Com01Err
         Dim strSQL As String
         Dim ds As DataSet = Nothing
         Dim oUri As typSyukkaByUriYmd
@@ -611,8 +611,8 @@ ExitProc:
                     Select Case iRet
                         ' No data (Inv) counts as success and leaves this line's Syukka list
                         ' empty.
-                        Case DbResultDefs.Com01Err.Inv
-                        Case DbResultDefs.Com01Err.Ok
+                        Case Com01Def.Com01Err.Inv
+                        Case Com01Def.Com01Err.Ok
                         Case Else
                             PO_ErrMsg = "受注出荷履歴、売上データヘッダの読み込みに失敗しました。"
                             Exit Function
@@ -677,7 +677,7 @@ ExitProc:
 
         'PO_ErrMsgがセットされているときエラー
 
-        Dim iRet As DbResultDefs.Com01Err
+        Dim iRet As Com01Def.Com01Err
         Dim strSQL As String
         Dim ds As DataSet = Nothing
 
@@ -723,9 +723,9 @@ ExitProc:
 
             Select Case iRet
 
-                Case DbResultDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
 
-                Case DbResultDefs.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     Return 15
 
                 Case Else

@@ -14,7 +14,7 @@ Partial Public Class OrderInputForm
 
 		Dim strSQL As String                                  'SQLステートメント
 		Dim objDs As DataSet = Nothing
-		Dim enmRtn As DbResultDefs.Com01Err
+		Dim enmRtn As Com01Def.Com01Err
 
 		' Starting at -255 means any exit before the success line reports failure. An exception
 		' leaves -255 and puts the exception text in PO_ErrMsg.
@@ -45,7 +45,7 @@ Partial Public Class OrderInputForm
 			' A result of Com01Err.Inv is returned as 15 with no message. Any other non-zero
 			' result sets a message but leaves -255.
 			If enmRtn <> 0 Then
-				If enmRtn = DbResultDefs.Com01Err.Inv Then
+				If enmRtn = Com01Def.Com01Err.Inv Then
 					Seek_D21_HTU_HD_and_D22_HTU_BD = 15
 					Exit Function
 				Else
@@ -94,7 +94,7 @@ Partial Public Class OrderInputForm
 
 		Dim strSQL As String                                  'SQLステートメント
 		Dim objDs As DataSet = Nothing
-		Dim enmRtn As DbResultDefs.Com01Err
+		Dim enmRtn As Com01Def.Com01Err
 
 		Seek_D21_HTU_HD_2 = -255
 		Try
@@ -112,7 +112,7 @@ Partial Public Class OrderInputForm
 			objDs = New DataSet
 			enmRtn = SystemFlags.gcnnMain.ExecuteAdapter(strSQL, objDs, "")
 			If enmRtn <> 0 Then
-				If enmRtn = DbResultDefs.Com01Err.Inv Then
+				If enmRtn = Com01Def.Com01Err.Inv Then
 					Seek_D21_HTU_HD_2 = 15
 					Exit Function
 				Else
@@ -150,7 +150,7 @@ Partial Public Class OrderInputForm
 
 		Dim strSQL As String                                  'SQLステートメント
 		Dim objDs As DataSet = Nothing
-		Dim enmRtn As DbResultDefs.Com01Err
+		Dim enmRtn As Com01Def.Com01Err
 
 		Seek_D11_URI_HD_and_D12_URI_BD = -255
 		Try
@@ -172,7 +172,7 @@ Partial Public Class OrderInputForm
 			objDs = New DataSet
 			enmRtn = SystemFlags.gcnnMain.ExecuteAdapter(strSQL, objDs, "")
 			If enmRtn <> 0 Then
-				If enmRtn = DbResultDefs.Com01Err.Inv Then
+				If enmRtn = Com01Def.Com01Err.Inv Then
 					Seek_D11_URI_HD_and_D12_URI_BD = 15
 					Exit Function
 				Else
@@ -210,7 +210,7 @@ Partial Public Class OrderInputForm
 
 		Dim strSQL As String                                  'SQLステートメント
 		Dim objDs As DataSet = Nothing
-		Dim enmRtn As DbResultDefs.Com01Err
+		Dim enmRtn As Com01Def.Com01Err
 
 		Seek_D31_SIR_HD_and_D32_SIR_BD = -255
 		Try
@@ -232,7 +232,7 @@ Partial Public Class OrderInputForm
 			objDs = New DataSet
 			enmRtn = SystemFlags.gcnnMain.ExecuteAdapter(strSQL, objDs, "")
 			If enmRtn <> 0 Then
-				If enmRtn = DbResultDefs.Com01Err.Inv Then
+				If enmRtn = Com01Def.Com01Err.Inv Then
 					Seek_D31_SIR_HD_and_D32_SIR_BD = 15
 					Exit Function
 				Else
@@ -270,7 +270,7 @@ Partial Public Class OrderInputForm
 
 		Dim strSQL As String                                  'SQLステートメント
 		Dim objDs As DataSet = Nothing
-		Dim enmRtn As DbResultDefs.Com01Err
+		Dim enmRtn As Com01Def.Com01Err
 
 		Seek_D41_NYUSYU_HD_and_D42_NYUSYU_BD = -255
 		Try
@@ -291,7 +291,7 @@ Partial Public Class OrderInputForm
 			objDs = New DataSet
 			enmRtn = SystemFlags.gcnnMain.ExecuteAdapter(strSQL, objDs, "")
 			If enmRtn <> 0 Then
-				If enmRtn = DbResultDefs.Com01Err.Inv Then
+				If enmRtn = Com01Def.Com01Err.Inv Then
 					Seek_D41_NYUSYU_HD_and_D42_NYUSYU_BD = 15
 					Exit Function
 				Else
@@ -327,7 +327,7 @@ Partial Public Class OrderInputForm
 
 		Dim strSQL As String                                  'SQLステートメント
 		Dim objDs As DataSet = Nothing
-		Dim enmRtn As DbResultDefs.Com01Err
+		Dim enmRtn As Com01Def.Com01Err
 
 		Seek_D11URI_HD_and_D12URI_BD_BD = -255
 		Try
@@ -348,7 +348,7 @@ Partial Public Class OrderInputForm
 			objDs = New DataSet
 			enmRtn = SystemFlags.gcnnMain.ExecuteAdapter(strSQL, objDs, "")
 			If enmRtn <> 0 Then
-				If enmRtn = DbResultDefs.Com01Err.Inv Then
+				If enmRtn = Com01Def.Com01Err.Inv Then
 					Seek_D11URI_HD_and_D12URI_BD_BD = 15
 					Exit Function
 				Else

@@ -363,7 +363,7 @@ Partial Public Class OrderInputForm
         ' Returns 0 when the lookup succeeds and 15 when ExecuteAdapter reports Inv, leaving
         ' PO_ErrMsg empty. Any other database result or an exception returns -255 with a message.
         Dim rtn As Integer = -255
-        Dim rc As DbResultDefs.Com01Err
+        Dim rc As Com01Def.Com01Err
         Dim wkstrSQL As String
         Dim ds As DataSet = Nothing
         Try
@@ -395,8 +395,8 @@ Partial Public Class OrderInputForm
 
                 ds = New DataSet
                 rc = gcnnMain.ExecuteAdapter(wkstrSQL, ds, "")
-                If rc <> DbResultDefs.Com01Err.Nml Then
-                    If rc = DbResultDefs.Com01Err.Inv Then
+                If rc <> Com01Def.Com01Err.Ok Then
+                    If rc = Com01Def.Com01Err.Inv Then
                         rtn = 15
                     Else
                         PO_ErrMsg = "商品マスタ、事業所マスタの読み込みに失敗しました。"

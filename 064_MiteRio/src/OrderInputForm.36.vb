@@ -174,7 +174,7 @@ Partial Public Class OrderInputForm
     Private Function GetHinCd(ByRef PO_ErrMsg As String) As Integer
 
         Dim sqlstr As String         'SQLステートメント用
-        Dim iRtn As DbResultDefs.Com01Err    ' 戻り値
+        Dim iRtn As Com01Def.Com01Err    ' 戻り値
         Dim ds As DataSet
 
         GetHinCd = -255
@@ -195,7 +195,7 @@ Partial Public Class OrderInputForm
             iRtn = gcnnMain.ExecuteAdapter(sqlstr, ds, "")
 
             Select Case iRtn
-                Case DbResultDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
 
                     ' The list is cleared first so repeated calls do not add duplicate entries.
                     Me.txtEditorStr_Cd.AutoCompleteCustomSource.Clear()
@@ -205,7 +205,7 @@ Partial Public Class OrderInputForm
                     Next
 
 
-                Case DbResultDefs.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     GetHinCd = 15
                     Exit Function
 
@@ -246,7 +246,7 @@ Partial Public Class OrderInputForm
                                   ByRef PO_ErrMsg As String) As Integer
 
         Dim sqlstr As String         'SQLステートメント用
-        Dim iRtn As DbResultDefs.Com01Err    ' 戻り値
+        Dim iRtn As Com01Def.Com01Err    ' 戻り値
         Dim ds As DataSet
 
         ReadPgHandle = -255
@@ -282,10 +282,10 @@ Partial Public Class OrderInputForm
             Select Case iRtn
                 ' The rows are not read. Success only means the query ran, whether or not a row
                 ' was found.
-                Case DbResultDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     'なにもしない
 
-                Case DbResultDefs.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     ReadPgHandle = 15
                     Exit Function
 

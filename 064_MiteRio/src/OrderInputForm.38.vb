@@ -624,9 +624,9 @@ Partial Public Class OrderInputForm
                 ' Exit Sub inside Try still runs Finally, which is what shows strErrMsg for these
                 ' cases.
                 Select Case SystemFlags.gcnnMain.ExecuteAdapter(sbSql.ToString, dsJyu, "")
-                    Case DbResultDefs.Com01Err.Ok
+                    Case Com01Def.Com01Err.Ok
                         strMoveJyuNo = CStr(dsJyu.Tables(0).Rows(0)("JYU_NO"))
-                    Case DbResultDefs.Com01Err.Inv
+                    Case Com01Def.Com01Err.Inv
                         strErrMsg = "一番前の伝票です。"
                         Exit Sub
                     Case Else
@@ -648,9 +648,9 @@ Partial Public Class OrderInputForm
                 sbSql.AppendLine("JYU_NO ASC ")
                 dsJyu = New DataSet
                 Select Case SystemFlags.gcnnMain.ExecuteAdapter(sbSql.ToString, dsJyu, "")
-                    Case DbResultDefs.Com01Err.Ok
+                    Case Com01Def.Com01Err.Ok
                         strMoveJyuNo = CStr(dsJyu.Tables(0).Rows(0)("JYU_NO"))
-                    Case DbResultDefs.Com01Err.Inv
+                    Case Com01Def.Com01Err.Inv
                         strErrMsg = "一番後の伝票です。"
                         Exit Sub
                     Case Else

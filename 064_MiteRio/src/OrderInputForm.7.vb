@@ -15,7 +15,7 @@ Partial Public Class OrderInputForm
 
         Dim iItem As Integer
 
-        Dim r As DbResultDefs.Com01Err
+        Dim r As Com01Def.Com01Err
 
         Dim strKOUMOKU As String
         Dim strSQL As String
@@ -43,10 +43,10 @@ Partial Public Class OrderInputForm
             strSQL = strSQL & " A.KAISYA_CD = '" & Replace(SystemFlags.gstrKaiCd, "'", "''") & "' "
             ds = New DataSet
             r = SystemFlags.gcnnMain.ExecuteAdapter(strSQL, ds, "")
-            If r <> DbResultDefs.Com01Err.Suc Then
+            If r <> Com01Def.Com01Err.Ok Then
                 ' An Inv result counts as success. The method returns 0 and every tab stop and
                 ' IsSkip flag stays as it was.
-                If r = DbResultDefs.Com01Err.Inv Then
+                If r = Com01Def.Com01Err.Inv Then
                     Return 0
                 Else
                     PO_ErrMsg = "項目スキップテーブルの読み込みに失敗しました。"

@@ -39,7 +39,7 @@ Public Class QuotationRepository
                                   Optional ByVal PI_GetHdOnly As Boolean = False) As Integer
 
         Dim intFC As Integer = -255
-        Dim com01err As DbResultDefs.Com01Err
+        Dim com01err As Com01Def.Com01Err
         Dim strSQL As String
         Dim ds As DataSet = Nothing
 
@@ -59,8 +59,8 @@ Public Class QuotationRepository
             ds = New DataSet
 
             com01err = m_Com01.ExecuteAdapter(strSQL, ds, "")
-            If com01err <> DbResultDefs.Com01Err.Ok Then
-                If com01err = DbResultDefs.Com01Err.Inv Then
+            If com01err <> Com01Def.Com01Err.Ok Then
+                If com01err = Com01Def.Com01Err.Inv Then
                     intFC = 15
                     GoTo PROC_EXIT
                 End If
@@ -121,7 +121,7 @@ PROC_EXIT:
                                  Optional ByVal PI_GetHdOnly As Boolean = False) As Integer
 
         Dim intFC As Integer = -255
-        Dim com01err As DbResultDefs.Com01Err
+        Dim com01err As Com01Def.Com01Err
         Dim strSQL As String
         Dim ds As DataSet = Nothing
         Dim strctBuf As New MitHeader
@@ -141,8 +141,8 @@ PROC_EXIT:
             ds = New DataSet
 
             com01err = m_Com01.ExecuteAdapter(strSQL, ds, "")
-            If com01err <> DbResultDefs.Com01Err.Ok Then
-                If com01err = DbResultDefs.Com01Err.Inv Then
+            If com01err <> Com01Def.Com01Err.Ok Then
+                If com01err = Com01Def.Com01Err.Inv Then
                     intFC = 15
                     GoTo PROC_EXIT
                 End If
@@ -704,7 +704,7 @@ PROC_EXIT:
 
             'トランザクション開始
             If PI_CanCommit Then
-                If m_Com01.BeginTrans() <> DbResultDefs.Com01Err.Ok Then
+                If m_Com01.BeginTrans() <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     GoTo PROC_EXIT
                 End If
@@ -830,7 +830,7 @@ PROC_EXIT:
 
             'トランザクション開始
             If PI_CanCommit Then
-                If m_Com01.BeginTrans() <> DbResultDefs.Com01Err.Ok Then
+                If m_Com01.BeginTrans() <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     GoTo PROC_EXIT
                 End If
@@ -1001,7 +1001,7 @@ PROC_EXIT:
 
             'トランザクション開始
             If PI_CanCommit Then
-                If m_Com01.BeginTrans() <> DbResultDefs.Com01Err.Ok Then
+                If m_Com01.BeginTrans() <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     GoTo PROC_EXIT
                 End If
@@ -1173,7 +1173,7 @@ PROC_EXIT:
 
             'トランザクション開始
             If PI_CanCommit Then
-                If m_Com01.BeginTrans() <> DbResultDefs.Com01Err.Ok Then
+                If m_Com01.BeginTrans() <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     GoTo PROC_EXIT
                 End If
@@ -1269,7 +1269,7 @@ PROC_EXIT:
                            Optional ByVal PI_OldCnter As Integer = -1) As Integer
 
         Dim intFC As Integer = -255
-        Dim com01err As DbResultDefs.Com01Err
+        Dim com01err As Com01Def.Com01Err
         Dim strSQL As New System.Text.StringBuilder
         Dim ds As DataSet = Nothing
 
@@ -1285,19 +1285,19 @@ PROC_EXIT:
             ds = New DataSet
             com01err = m_Com01.ExecuteAdapter(strSQL.ToString, ds, "")
             Select Case com01err
-                Case DbResultDefs.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     '他端末もしくは自端末で処理中
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため更新できません。" & vbCrLf & _
                                 "(見積データヘッダ　データNo[" & MDataNo & "])"
                     GoTo PROC_EXIT
-                Case DbResultDefs.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     'レコードなし
                     intFC = -150
                     PO_ErrMsg = "対象の見積データは他端末もしくは自端末により削除されています。" & vbCrLf & _
                         "(見積データヘッダ　データNo[" & MDataNo & "])"
                     GoTo PROC_EXIT
 
-                Case DbResultDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     '取得OK
                     If PI_OldCnter <> -1 Then   '省略なしの場合は、更新カウンタの確認を行う
                         Dim dt As DataTable = ds.Tables(0)
@@ -1354,7 +1354,7 @@ PROC_EXIT:
                                         ByRef PO_ErrMsg As String) As Integer
 
         Dim intFC As Integer = -255
-        Dim com01err As DbResultDefs.Com01Err
+        Dim com01err As Com01Def.Com01Err
         Dim strSQL As New System.Text.StringBuilder
         Dim intSQLRecCnt As Integer
 
@@ -1490,18 +1490,18 @@ PROC_EXIT:
             'SQL実行
             com01err = m_Com01.RunSql(strSQL.ToString, intSQLRecCnt)
             Select Case com01err
-                Case DbResultDefs.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     '他端末もしくは自端末で処理中
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbCrLf & _
                                 "(見積データヘッダ　データNo[" & PI_HdStruct.MDATA_NO & "])"
                     GoTo PROC_EXIT
-                Case DbResultDefs.Com01Err.PrKeyErr
+                Case Com01Def.Com01Err.PrKeyErr
                     '主キーエラー
                     PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbCrLf & _
                                 "(見積データヘッダ　データNo[" & PI_HdStruct.MDATA_NO & "])"
                     GoTo PROC_EXIT
 
-                Case DbResultDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     '登録処理成功
                 Case Else
                     PO_ErrMsg = "見積データヘッダの追加に失敗しました。" & vbCrLf & _
@@ -1536,7 +1536,7 @@ PROC_EXIT:
                                          ByRef PO_ErrMsg As String) As Integer
 
         Dim intFC As Integer = -255
-        Dim com01err As DbResultDefs.Com01Err
+        Dim com01err As Com01Def.Com01Err
         Dim strSQL As New System.Text.StringBuilder
         Dim intSQLRecCnt As Integer
 
@@ -1622,13 +1622,13 @@ PROC_EXIT:
             'SQL実行
             com01err = m_Com01.RunSql(strSQL.ToString, intSQLRecCnt)
             Select Case com01err
-                Case DbResultDefs.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     '他端末もしくは自端末で処理中
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf & _
                                 "(見積データヘッダ　データNo[" & PI_HdStruct.MDATA_NO & "])"
                     GoTo PROC_EXIT
 
-                Case DbResultDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     '更新処理成功
 
                     '更新レコードが０件の場合は、他で更新されたとみなす
@@ -1671,7 +1671,7 @@ PROC_EXIT:
                                          ByRef PO_ErrMsg As String) As Integer
 
         Dim intFC As Integer = -255
-        Dim com01err As DbResultDefs.Com01Err
+        Dim com01err As Com01Def.Com01Err
         Dim strSQL As New System.Text.StringBuilder
         Dim intSQLRecCnt As Integer
 
@@ -1687,13 +1687,13 @@ PROC_EXIT:
             'SQL実行
             com01err = m_Com01.RunSql(strSQL.ToString, intSQLRecCnt)
             Select Case com01err
-                Case DbResultDefs.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     '他端末もしくは自端末で処理中
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf & _
                                 "(見積データヘッダ　データNo[" & MDataNo & "])"
                     GoTo PROC_EXIT
 
-                Case DbResultDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     '更新処理成功
 
                 Case Else
@@ -1735,7 +1735,7 @@ PROC_EXIT:
                                       ByRef PO_ErrMsg As String) As Integer
 
         Dim intFC As Integer = -255
-        Dim com01err As DbResultDefs.Com01Err
+        Dim com01err As Com01Def.Com01Err
         Dim strSQL As New System.Text.StringBuilder
         Dim intSQLRecCnt As Integer
 
@@ -1868,19 +1868,19 @@ PROC_EXIT:
             'SQL実行
             com01err = m_Com01.RunSql(strSQL.ToString, intSQLRecCnt)
             Select Case com01err
-                Case DbResultDefs.Com01Err.PrKeyErr
+                Case Com01Def.Com01Err.PrKeyErr
                     '主キーエラー
                     PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbCrLf & _
                                 "(見積データボディ　データNo[" & MDataNo & "]　明細SEQ[" & PI_BdStruct.MMEI_SEQ & "])"
                     GoTo PROC_EXIT
 
-                Case DbResultDefs.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     '他端末もしくは自端末で処理中
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbCrLf & _
                                 "(見積データボディ　データNo[" & MDataNo & "]　明細SEQ[" & PI_BdStruct.MMEI_SEQ & "])"
                     GoTo PROC_EXIT
 
-                Case DbResultDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     '更新処理成功
 
                 Case Else
@@ -1922,7 +1922,7 @@ PROC_EXIT:
                                       ByRef PO_ErrMsg As String) As Integer
 
         Dim intFC As Integer = -255
-        Dim com01err As DbResultDefs.Com01Err
+        Dim com01err As Com01Def.Com01Err
         Dim strSQL As New System.Text.StringBuilder
         Dim intSQLRecCnt As Integer
 
@@ -1996,13 +1996,13 @@ PROC_EXIT:
             'SQL実行
             com01err = m_Com01.RunSql(strSQL.ToString, intSQLRecCnt)
             Select Case com01err
-                Case DbResultDefs.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     '他端末もしくは自端末で処理中
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf & _
                                 "(見積データボディ　データNo[" & MDataNo & "]　明細SEQ[" & PI_BdStruct.MMEI_SEQ & "])"
                     GoTo PROC_EXIT
 
-                Case DbResultDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     '更新処理成功
 
                     '更新レコードが０件の場合は、他で更新されたとみなす
@@ -2048,7 +2048,7 @@ PROC_EXIT:
                                       Optional ByVal PI_JMeiSeq As Integer = -1) As Integer
 
         Dim intFC As Integer = -255
-        Dim com01err As DbResultDefs.Com01Err
+        Dim com01err As Com01Def.Com01Err
         Dim strSQL As New System.Text.StringBuilder
         Dim intSQLRecCnt As Integer
 
@@ -2067,7 +2067,7 @@ PROC_EXIT:
             'SQL実行
             com01err = m_Com01.RunSql(strSQL.ToString, intSQLRecCnt)
             Select Case com01err
-                Case DbResultDefs.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     '他端末もしくは自端末で処理中
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。"
                     If PI_JMeiSeq <> -1 Then
@@ -2079,7 +2079,7 @@ PROC_EXIT:
                     End If
                     GoTo PROC_EXIT
 
-                Case DbResultDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     '更新処理成功
 
                 Case Else
@@ -2126,7 +2126,7 @@ PROC_EXIT:
                                        ByRef PO_ErrMsg As String) As Integer
 
         Dim intFC As Integer = -255
-        Dim com01err As DbResultDefs.Com01Err
+        Dim com01err As Com01Def.Com01Err
         Dim strSQL As New System.Text.StringBuilder
         Dim intSQLRecCnt As Integer
 
@@ -2248,19 +2248,19 @@ PROC_EXIT:
             'SQL実行
             com01err = m_Com01.RunSql(strSQL.ToString, intSQLRecCnt)
             Select Case com01err
-                Case DbResultDefs.Com01Err.PrKeyErr
+                Case Com01Def.Com01Err.PrKeyErr
                     '主キーエラー
                     PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbCrLf & _
                                 "(見積履歴データヘッダ　データNo[" & MDataNo & "]　更新日時[" & PI_MntYmd & "])"
                     GoTo PROC_EXIT
 
-                Case DbResultDefs.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     '他端末もしくは自端末で処理中
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbCrLf & _
                                 "(見積履歴データヘッダ　データNo[" & MDataNo & "]　更新日時[" & PI_MntYmd & "])"
                     GoTo PROC_EXIT
 
-                Case DbResultDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     '更新処理成功
 
                 Case Else
@@ -2301,7 +2301,7 @@ PROC_EXIT:
                                             ByRef PO_ErrMsg As String) As Integer
 
         Dim intFC As Integer = -255
-        Dim com01err As DbResultDefs.Com01Err
+        Dim com01err As Com01Def.Com01Err
         Dim strSQL As New System.Text.StringBuilder
         Dim intSQLRecCnt As Integer
 
@@ -2440,19 +2440,19 @@ PROC_EXIT:
             'SQL実行
             com01err = m_Com01.RunSql(strSQL.ToString, intSQLRecCnt)
             Select Case com01err
-                Case DbResultDefs.Com01Err.PrKeyErr
+                Case Com01Def.Com01Err.PrKeyErr
                     '主キーエラー
                     PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbCrLf & _
                                 "(見積履歴データボディ　データNo[" & MDataNo & "]　明細SEQ[全て]　更新日時[" & PI_MntYmd & "])"
                     GoTo PROC_EXIT
 
-                Case DbResultDefs.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     '他端末もしくは自端末で処理中
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbCrLf & _
                                 "(見積履歴データボディ　データNo[" & MDataNo & "]　明細SEQ[全て]　更新日時[" & PI_MntYmd & "])"
                     GoTo PROC_EXIT
 
-                Case DbResultDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     '更新処理成功
 
                 Case Else
@@ -2491,7 +2491,7 @@ PROC_EXIT:
                                           ByRef PO_ErrMsg As String) As Integer
 
         Dim intFC As Integer = -255
-        Dim com01err As DbResultDefs.Com01Err
+        Dim com01err As Com01Def.Com01Err
         Dim strSQL As New System.Text.StringBuilder
         Dim intSQLRecCnt As Integer
 
@@ -2508,13 +2508,13 @@ PROC_EXIT:
             'SQL実行
             com01err = m_Com01.RunSql(strSQL.ToString, intSQLRecCnt)
             Select Case com01err
-                Case DbResultDefs.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     '他端末もしくは自端末で処理中
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf & _
                                 "(納入先マスタ　納入先コード[" & PI_NounyuCd & "])"
                     GoTo PROC_EXIT
 
-                Case DbResultDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     '更新処理成功
 
                 Case Else

@@ -2232,7 +2232,7 @@ Proc_Exit:
                                             ByRef PO_Struct As PriceMasterRecord, ByRef PO_ErrMsg As String) As Integer
 
         Dim LW_RtCode As Integer = -255
-        Dim LW_RetVal As DbResultDefs.Com01Err
+        Dim LW_RetVal As Com01Def.Com01Err
         Dim LW_Sql As String
         Dim LW_Dt As DataSet = Nothing
 
@@ -2261,7 +2261,7 @@ Proc_Exit:
             LW_RetVal = gcnnMain.ExecuteAdapter(LW_Sql, LW_Dt, "")
 
             Select Case LW_RetVal
-                Case DbResultDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
 
                     ' Only the first row is used. TRK_TNK_NUKI receives the registered sales
                     ' price.
@@ -2274,7 +2274,7 @@ Proc_Exit:
 
                     End With
 
-                Case DbResultDefs.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
 
                     LW_RtCode = 15
 
@@ -2328,7 +2328,7 @@ Proc_Exit:
                                               ByRef PO_Struct As PriceMasterRecord, ByRef PO_ErrMsg As String) As Integer
 
         Dim LW_RtCode As Integer = -255
-        Dim LW_RetVal As DbResultDefs.Com01Err
+        Dim LW_RetVal As Com01Def.Com01Err
         Dim LW_Sql As New StringBuilder
         Dim LW_Dt As DataSet = Nothing
 
@@ -2406,7 +2406,7 @@ Proc_Exit:
             LW_RetVal = gcnnMain.ExecuteAdapter(LW_Sql.ToString, LW_Dt, "")
 
             Select Case LW_RetVal
-                Case DbResultDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
 
                     With LW_Dt.Tables(0).Rows(0)
 
@@ -2416,7 +2416,7 @@ Proc_Exit:
 
                     End With
 
-                Case DbResultDefs.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
 
                     LW_RtCode = 15
 
@@ -3119,7 +3119,7 @@ Proc_Exit:
                                             ByRef PO_Struct As PriceMasterRecord, ByRef PO_ErrMsg As String) As Integer
 
         Dim LW_RtCode As Integer = -255
-        Dim LW_RetVal As DbResultDefs.Com01Err
+        Dim LW_RetVal As Com01Def.Com01Err
         Dim LW_Sql As String
         Dim LW_Dt As DataSet = Nothing
 
@@ -3146,7 +3146,7 @@ Proc_Exit:
             LW_RetVal = gcnnMain.ExecuteAdapter(LW_Sql, LW_Dt, "")
 
             Select Case LW_RetVal
-                Case DbResultDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
 
                     With LW_Dt.Tables(0).Rows(0)
 
@@ -3156,7 +3156,7 @@ Proc_Exit:
 
                     End With
 
-                Case DbResultDefs.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
 
                     LW_RtCode = 15
 
@@ -3214,7 +3214,7 @@ Proc_Exit:
                                          ByRef PO_ErrMsg As String) As Integer
 
         Dim LW_RtCode As Integer = -255
-        Dim LW_RetVal As DbResultDefs.Com01Err
+        Dim LW_RetVal As Com01Def.Com01Err
         Dim LW_Sql As New StringBuilder
         Dim LW_Dt As DataSet = Nothing
 
@@ -3250,7 +3250,7 @@ Proc_Exit:
             LW_RetVal = gcnnMain.ExecuteAdapter(LW_Sql.ToString, LW_Dt, "")
 
             Select Case LW_RetVal
-                Case DbResultDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
 
                     With LW_Dt.Tables(0).Rows(0)
 
@@ -3259,7 +3259,7 @@ Proc_Exit:
 
                     End With
 
-                Case DbResultDefs.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
 
                     LW_RtCode = 15
 
@@ -3310,7 +3310,7 @@ Proc_Exit:
     Private Function Read_M57_KOUSYU_TNK(PI_KousyuCd As String, PI_TankaKbn As String, ByRef PO_HinBnrTnk As Decimal, ByRef PO_ErrMsg As String) As Integer
 
         Dim LW_RtCode As Integer = -255
-        Dim LW_RetVal As DbResultDefs.Com01Err
+        Dim LW_RetVal As Com01Def.Com01Err
         Dim LW_Sql As New StringBuilder
         Dim LW_Dt As DataSet = Nothing
 
@@ -3334,7 +3334,7 @@ Proc_Exit:
             LW_RetVal = gcnnMain.ExecuteAdapter(LW_Sql.ToString, LW_Dt, "")
 
             Select Case LW_RetVal
-                Case DbResultDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
 
                     With LW_Dt.Tables(0).Rows(0)
 
@@ -3351,7 +3351,7 @@ Proc_Exit:
 
                     End With
 
-                Case DbResultDefs.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
 
                     LW_RtCode = 15
 
@@ -3405,7 +3405,7 @@ Proc_Exit:
                                        ByRef PO_Tnk As Decimal, ByRef PO_ErrMsg As String) As Integer
 
         Dim LW_RtCode As Integer = -255
-        Dim LW_RetVal As DbResultDefs.Com01Err
+        Dim LW_RetVal As Com01Def.Com01Err
         Dim LW_Sql As New StringBuilder
         Dim LW_Dt As DataSet = Nothing
 
@@ -3480,7 +3480,7 @@ Proc_Exit:
                 LW_RetVal = gcnnMain.ExecuteAdapter(LW_Sql.ToString, LW_Dt, "")
 
                 Select Case LW_RetVal
-                    Case DbResultDefs.Com01Err.Ok
+                    Case Com01Def.Com01Err.Ok
 
                         With LW_Dt.Tables(0).Rows(0)
 
@@ -3501,7 +3501,7 @@ Proc_Exit:
 
                         End With
 
-                    Case DbResultDefs.Com01Err.Inv
+                    Case Com01Def.Com01Err.Inv
 
                         LW_RtCode = 15
 

@@ -203,7 +203,7 @@ Partial Public Class CLS_D11_Uri
                 Case Com01Def.Com01Err.PrKeyErr
                     PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbCrLf &
                                 "(売上データボディ　データNo[" & PI_DataNo & "]　明細SEQ[" & PI_BdStruct.MEI_SEQ & "])"
-                Case Com01Def.Com01Err.Success
+                Case Com01Def.Com01Err.Ok
                     Return 0
                 ' Every other non-success category ends here with a generic insert failure
                 ' message.
@@ -333,7 +333,7 @@ Partial Public Class CLS_D11_Uri
                 Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf &
                                 "(売上データボディ　データNo[" & PI_DataNo & "]　明細SEQ[" & PI_BdStruct.MEI_SEQ & "])"
-                Case Com01Def.Com01Err.Success
+                Case Com01Def.Com01Err.Ok
                     ' RunSql can report Success even when the WHERE clause matched no line. A row
                     ' count of 0 is therefore treated as a missing row: the method returns -255
                     ' with a message.
@@ -408,7 +408,7 @@ Partial Public Class CLS_D11_Uri
                     End If
                 ' Unlike Update, the row count is not checked here. Deleting a line or slip that
                 ' has no rows still returns 0.
-                Case Com01Def.Com01Err.Success
+                Case Com01Def.Com01Err.Ok
                     Return 0
                 Case Else
                     PO_ErrMsg = "売上データボディの更新に失敗しました。"

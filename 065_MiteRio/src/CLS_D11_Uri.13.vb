@@ -40,7 +40,7 @@ Partial Public Class CLS_D11_Uri
 
             oErr = m_Com01.RunSql(strSql, 0)
 
-            If oErr <> Com01Err.Success Then
+            If oErr <> Com01Err.Ok Then
                 ' A lock error gets its own message saying this or another terminal is processing.
                 ' Every other failure gets the general update-failed message.
                 If oErr = Com01Err.LockErr Then
@@ -114,7 +114,7 @@ Partial Public Class CLS_D11_Uri
 
             oErr = m_Com01.RunSql(strSql, 0)
 
-            If oErr <> Com01Err.Success Then
+            If oErr <> Com01Err.Ok Then
                 ' A duplicate primary key is reported separately: another terminal, or this one,
                 ' already registered the same row. Nothing is written and -255 is returned.
                 If oErr = Com01Err.PrKeyErr Then
@@ -162,7 +162,7 @@ Partial Public Class CLS_D11_Uri
 
             oErr = m_Com01.RunSql(strSql, 0)
 
-            If oErr <> Com01Err.Success Then
+            If oErr <> Com01Err.Ok Then
                 If oErr = Com01Err.LockErr Then
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" &
                                 vbCrLf & "(回収予定データ　請求先ｺｰﾄﾞ[" & PI_SeqskCd & "]　請求締日[" & PI_SimeYmd & "])"
@@ -202,7 +202,7 @@ Partial Public Class CLS_D11_Uri
 
             oErr = m_Com01.RunSql(strSql, 0)
 
-            If oErr <> Com01Err.Success Then
+            If oErr <> Com01Err.Ok Then
                 If oErr = Com01Err.LockErr Then
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" &
                                 vbCrLf & "(回収予定データ　売上データNo[" & PI_DataNo & "])"
@@ -248,7 +248,7 @@ Partial Public Class CLS_D11_Uri
 
             oErr = m_Com01.RunSql(strSql, 0)
 
-            If oErr <> Com01Err.Success Then
+            If oErr <> Com01Err.Ok Then
                 If oErr = Com01Err.LockErr Then
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" &
                                 vbCrLf & "(回収予定データ　請求先ｺｰﾄﾞ[" & PI_SeqskCd & "]　請求締日[" & PI_SimeYmd & "])"
@@ -293,7 +293,7 @@ Partial Public Class CLS_D11_Uri
 
             oErr = m_Com01.RunSql(strSql, 0)
 
-            If oErr <> Com01Err.Success Then
+            If oErr <> Com01Err.Ok Then
                 If oErr = Com01Err.LockErr Then
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" &
                                 vbCrLf & "(得意先マスタ　請求先ｺｰﾄﾞ[" & PI_SeqskCd & "])"
@@ -337,7 +337,7 @@ Partial Public Class CLS_D11_Uri
 
             oErr = m_Com01.RunSql(strSql, 0)
 
-            If oErr <> Com01Err.Success Then
+            If oErr <> Com01Err.Ok Then
                 If oErr = Com01Err.LockErr Then
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" &
                                 vbCrLf & "(納入先マスタ　納入先ｺｰﾄﾞ[" & PI_NounyuCd & "])"

@@ -180,7 +180,7 @@ Partial Public Class CLS_D11_Uri
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbCrLf & _
                                 "(売上データヘッダ　データNo[" & PI_HdStruct.DATA_NO & "])"
                     Exit Function
-                Case Com01Def.Com01Err.Successful   '成功
+                Case Com01Def.Com01Err.Ok   '成功
                     '処理なし
                 Case Else                           '失敗
                     PO_ErrMsg = "売上データヘッダの追加に失敗しました。" & vbCrLf & _
@@ -313,7 +313,7 @@ Partial Public Class CLS_D11_Uri
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf & _
                                 "(売上データヘッダ　データNo[" & PI_HdStruct.DATA_NO & "])"
                     Exit Function
-                Case Com01Def.Com01Err.Successful   '成功
+                Case Com01Def.Com01Err.Ok   '成功
                     If iRecCnt = 0 Then
                         PO_ErrMsg = "更新データがありませんでした。" & vbCrLf & _
                                     "(売上データヘッダ　データNo[" & PI_HdStruct.DATA_NO & "])"
@@ -365,7 +365,7 @@ Partial Public Class CLS_D11_Uri
 
             rc = m_Com01.RunSql(sSql.ToString, 0)
             Select Case rc
-                Case Com01Def.Com01Err.Successful   '成功
+                Case Com01Def.Com01Err.Ok   '成功
                 Case Com01Def.Com01Err.LockErr      'ロック中
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf & _
                                 "(売上データヘッダ　データNo[" & PI_DataNo & "])"

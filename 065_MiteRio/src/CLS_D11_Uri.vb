@@ -55,7 +55,7 @@ Partial Public Class CLS_D11_Uri
             SqlStr = MakeSqlRead(PI_GetHdOnly)
             ds = New DataSet
             RtnCom01 = m_Com01.ExecuteAdapter(SqlStr, ds, "")
-            If RtnCom01 <> Com01Def.Com01Err.Suc Then
+            If RtnCom01 <> Com01Def.Com01Err.Ok Then
                 ' Inv returns 15 with an empty message. Any other failure keeps -255 and sets a
                 ' message.
                 If RtnCom01 = Com01Def.Com01Err.Inv Then
@@ -130,7 +130,7 @@ Partial Public Class CLS_D11_Uri
             SqlStr = MakeSqlRead(PI_GetHdOnly)
             ds = New DataSet
             RtnCom01 = m_Com01.ExecuteAdapter(SqlStr, ds, "")
-            If RtnCom01 <> Com01Def.Com01Err.Suc Then
+            If RtnCom01 <> Com01Def.Com01Err.Ok Then
                 If RtnCom01 = Com01Def.Com01Err.Inv Then
                     RtnCD = 15
                     Exit Try

@@ -41,7 +41,7 @@ Partial Public Class FRM_D11_001
 
             dsData = New DataSet
             objCom01Err = FK01.gcnnMain.ExecuteAdapter(strSQL, dsData, "")
-            If objCom01Err <> Com01Def.Com01Err.Nml Then
+            If objCom01Err <> Com01Def.Com01Err.Ok Then
                 ' Inv means no matching rows. That returns 0 with nothing changed and an empty
                 ' message.
                 If objCom01Err = Com01Def.Com01Err.Inv Then

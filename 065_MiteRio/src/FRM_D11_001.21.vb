@@ -676,7 +676,7 @@ Partial Public Class FRM_D11_001
             Dsr = New DataSet
             w_ErrCd = FK01.gcnnMain.ExecuteAdapter(w_SQL, Dsr, "")
 
-            If w_ErrCd <> Com01Def.Com01Err.Suc Then
+            If w_ErrCd <> Com01Def.Com01Err.Ok Then
                 If w_ErrCd = Com01Def.Com01Err.Inv Then
                     Return 15
                 End If

@@ -594,7 +594,7 @@ namespace MiteRio
                 SQLStr += "  " + "M52.KAISYA_CD = '" + FK01.gstrKaiCd + "' ";
                 UPd_Ds = new DataSet();
                 ret = FK01.gcnnMain.ExecuteAdapter(SQLStr, ref UPd_Ds, "");
-                if (ret != Com01Def.Com01Err.Non)
+                if (ret != Com01Def.Com01Err.Ok)
                 {
                     // For Inv, 15 is returned with no message, which callers can tell apart from a
                     // read failure.

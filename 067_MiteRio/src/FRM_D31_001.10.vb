@@ -45,7 +45,7 @@ Partial Public Class FRM_D31_001
 
             ds = New DataSet
             utypErr = gcnnMain.ExecuteAdapter(strSQL, ds, "")
-            If utypErr <> Com01Def.Com01Err.Suc Then
+            If utypErr <> Com01Def.Com01Err.Ok Then
                 ' Inv means no rows matched. That is a normal end with nothing skipped and no
                 ' message.
                 If utypErr = Com01Def.Com01Err.Inv Then '該当データがない

@@ -266,7 +266,7 @@ Partial Public Class FRM_D31_001
             dstTemp = New DataSet
             com01Err = FK01.gcnnMain.ExecuteAdapter(strSQL, dstTemp, "")
             Select Case com01Err
-                Case Com01Def.Com01Err.Nml
+                Case Com01Def.Com01Err.Ok
                     r = dstTemp.Tables(0).Rows(0)
 
                     ' HIN_NM and JIGYOU_CD are not null-guarded. DBNull makes CStr throw, and the

@@ -515,7 +515,7 @@ Partial Public Class FRM_D31_001
 
             myDs = New DataSet
             udtRet = FK01.gcnnMain.ExecuteAdapter(SQLStr.ToString, myDs, "")
-            If udtRet <> Com01Def.Com01Err.Suc Then
+            If udtRet <> Com01Def.Com01Err.Ok Then
                 ' The Inv result returns 15 and leaves PO_ErrMsg empty. Other failures return -255
                 ' with a read-failure message.
                 If udtRet = Com01Def.Com01Err.Inv Then

@@ -23,7 +23,7 @@ Partial Public Class StockEntryForm
                                   ByRef PO_JiryouRm As String,
                                   ByRef PO_ErrMsg As String) As Integer
         Dim iRtn As Integer = -255
-        Dim errSth As CommonDefs.Com01Err
+        Dim errSth As Com01Def.Com01Err
         Dim SqlStr As String
         Dim HimabotarSet As DataSet = Nothing
 
@@ -59,7 +59,7 @@ Partial Public Class StockEntryForm
             HimabotarSet = New DataSet
             errSth = AppGlobals.gcnnMain.ExecuteAdapter(SqlStr, HimabotarSet, "")
             If errSth <> 0 Then
-                If errSth = CommonDefs.Com01Err.Inv Then
+                If errSth = Com01Def.Com01Err.Inv Then
                     'データが０件だった場合
                     iRtn = 15
                     Exit Try

@@ -259,7 +259,7 @@ Partial Public Class StockEntryForm
 
             ds = New DataSet()
             Select Case gcnnMain.ExecuteAdapter(strSQL, ds, "")
-                Case CommonDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
 
                     ' The list is cleared first so that repeated loads do not add duplicates. An
                     ' empty result leaves autocomplete with no entries.
@@ -268,7 +268,7 @@ Partial Public Class StockEntryForm
                         txtEditorStr_Cd.AutoCompleteCustomSource.Add(CStr(ds.Tables(0).Rows(i).Item("HIN_CD")).ToString())
                     Next
 
-                Case CommonDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     Return 15
 
                 Case Else

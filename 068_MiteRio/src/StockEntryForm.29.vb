@@ -18,7 +18,7 @@ Partial Public Class StockEntryForm
 
         GetLotRrenban = -255
 
-        Dim WW_Ret As CommonDefinitions.Com01Err
+        Dim WW_Ret As Com01Def.Com01Err
         Dim WW_Sql As New System.Text.StringBuilder
         Dim WW_DtTmp As DataSet = Nothing
         Dim WW_Ds As DataSet = Nothing
@@ -147,7 +147,7 @@ Partial Public Class StockEntryForm
             WW_Ret = gcnnMain.ExecuteAdapter(WW_Sql.ToString, WW_DtTmp, "")
 
             If WW_Ret <> 0 Then
-                If WW_Ret = CommonDefinitions.Com01Err.Inv Then
+                If WW_Ret = Com01Def.Com01Err.Inv Then
                     GetLotRrenban = 15
                     Exit Function
                 Else

@@ -366,12 +366,12 @@ Partial Public Class StockEntryForm
 
                 ds = New DataSet
                 Select Case gcnnMain.ExecuteAdapter(strSql.ToString, ds, "")
-                    Case CommonDefinitions.Com01Err.Ok
+                    Case Com01Def.Com01Err.Ok
                         ' Rows(0) is the nearest slip because of the DESC order. This relies on Ok
                         ' meaning at least one row was returned.
                         NextDENNO = CStr(ds.Tables(0).Rows(0)("DEN_NO"))
                     ' Inv is treated as "no neighbouring slip".
-                    Case CommonDefinitions.Com01Err.Inv
+                    Case Com01Def.Com01Err.Inv
                         strEM = "一番前の伝票です。"
                         ' Exit Sub still runs Finally, which shows strEM.
                         Exit Sub
@@ -395,9 +395,9 @@ Partial Public Class StockEntryForm
 
                 ds = New DataSet
                 Select Case gcnnMain.ExecuteAdapter(strSql.ToString, ds, "")
-                    Case CommonDefinitions.Com01Err.Ok
+                    Case Com01Def.Com01Err.Ok
                         NextDENNO = CStr(ds.Tables(0).Rows(0)("DEN_NO"))
-                    Case CommonDefinitions.Com01Err.Inv
+                    Case Com01Def.Com01Err.Inv
                         strEM = "一番後の伝票です。"
                         Exit Sub
                     Case Else

@@ -513,7 +513,7 @@ Partial Public Class StockEntryForm
     Private Function SkipSetting_By_C11_KOUMOKU(ByRef PO_ErrMsg As String) As Integer
         SkipSetting_By_C11_KOUMOKU = -255
 
-        Dim ret As CommonDefs.Com01Err
+        Dim ret As Com01Def.Com01Err
         Dim strSQL As String
         Dim rcdSet As DataSet
         rcdSet = Nothing
@@ -536,7 +536,7 @@ Partial Public Class StockEntryForm
             '実行
             ret = AppGlobals.gcnnMain.ExecuteAdapter(strSQL, rcdSet, "")
             If ret <> 0 Then
-                If ret = CommonDefs.Com01Err.Inv Then
+                If ret = Com01Def.Com01Err.Inv Then
                     SkipSetting_By_C11_KOUMOKU = 0
                 Else
                     PO_ErrMsg = "項目スキップテーブルの読み込みに失敗しました。"

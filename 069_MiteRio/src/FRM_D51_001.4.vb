@@ -590,7 +590,7 @@ Partial Public Class FRM_D51_001
             dstKoumoku = New DataSet
             reccom = gcnnMain.ExecuteAdapter(strSQL, dstKoumoku, "")
             Select Case reccom
-                Case Com01Def.Com01Err.Suc                  '読込成功
+                Case Com01Def.Com01Err.Ok                  '読込成功
                 ' No matching rows counts as success with nothing skipped.
                 Case Com01Def.Com01Err.Inv                  '該当なし
                     SkipSetting_By_C11_KOUMOKU = 0

@@ -229,7 +229,7 @@ Partial Public Class FRM_D51_001
 
             DsRes = New DataSet
             Select Case gcnnMain.ExecuteAdapter(w_sql, DsRes, "")
-                Case Com01Def.Com01Err.Nom
+                Case Com01Def.Com01Err.Ok
                 Case Com01Def.Com01Err.Inv
                     Exit Function
                 Case Else
@@ -317,7 +317,7 @@ Partial Public Class FRM_D51_001
             ' The shared conditions are filled in before MakeSqlRead is called.
             Rc = gcnnMain.ExecuteAdapter(w_SQL, Ds, "")
             Select Case Rc
-                Case Com01Def.Com01Err.Nom
+                Case Com01Def.Com01Err.Ok
                 Case Com01Def.Com01Err.Inv
                     GetMeisaiData = 15
                     If radLotFl_Lot.Checked = False Then

@@ -1110,7 +1110,7 @@ ExitTry:
             intRtn = FK01.gcnnMain.ExecuteAdapter(sbSQL.ToString, dsCommon, "")
             ' Inv is mapped to 15, which ErrCheck reports as "lot not in the count warehouse". Any
             ' other failure returns -255 with a read error message.
-            If intRtn <> Com01Def.Com01Err.Suc Then
+            If intRtn <> Com01Def.Com01Err.Ok Then
                 If intRtn = Com01Def.Com01Err.Inv Then
                     RetVal = 15
                     ' Exit Try still runs the Finally block, so the DataSet is disposed on every

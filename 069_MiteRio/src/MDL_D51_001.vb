@@ -305,7 +305,7 @@ Module MDL_D51_001
             ds = New DataSet
             intResult = gcnnMain.ExecuteAdapter(sbSql.ToString(), ds, "")
 
-            If (intResult <> Com01Def.Com01Err.Suc) Then
+            If (intResult <> Com01Def.Com01Err.Ok) Then
                 ' An Inv result is returned as success (0), with both prices left at zero.
                 If (intResult = Com01Def.Com01Err.Inv) Then
                     intRtn = 0
@@ -513,7 +513,7 @@ Module MDL_D51_001
             intResult = gcnnMain.ExecuteAdapter(sbSql.ToString(), ds, "")
 
             ' An Inv result is returned as success, with both lot prices left at zero.
-            If (intResult <> Com01Def.Com01Err.Suc) Then
+            If (intResult <> Com01Def.Com01Err.Ok) Then
                 If (intResult = Com01Def.Com01Err.Inv) Then
                     intRtn = 0
                 Else
@@ -583,7 +583,7 @@ Module MDL_D51_001
             sbWkSql.AppendLine("DELETE FROM WD15_TANA WHERE KAISYA_CD = '" & gstrKaiCd & "' AND TANID = '" & gstrTanmatu & "' ")
             ' The delete and the insert are separate RunSql calls. If the insert fails, this
             ' terminal's work rows are already gone.
-            If (gcnnMain.RunSql(sbWkSql.ToString, 0) <> Com01Def.Com01Err.Suc) Then
+            If (gcnnMain.RunSql(sbWkSql.ToString, 0) <> Com01Def.Com01Err.Ok) Then
                 PO_ErrMsg = "棚卸ワークの削除に失敗しました"
                 Exit Try
             End If
@@ -667,7 +667,7 @@ Module MDL_D51_001
             ' with any nonzero total is kept, even a negative one.
             sbWkSql.AppendLine("  NOT(A.SUR=0 AND A.JUR =0 AND A.NAGASA = 0 AND A.ZEIOFF = 0) ")
 
-            If gcnnMain.RunSql(sbWkSql.ToString, 0) <> Com01Def.Com01Err.Suc Then
+            If gcnnMain.RunSql(sbWkSql.ToString, 0) <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "棚卸ワーク追加に失敗しました"
                 Exit Try
             End If
@@ -750,7 +750,7 @@ Module MDL_D51_001
             sbSql.AppendLine("  '" & Replace(PI_LotNo, "'", "''") & "', ")
             sbSql.AppendLine("  " & PI_LotRenban & ") ")
 
-            If gcnnMain.RunSql(sbSql.ToString, 0) <> Com01Def.Com01Err.Suc Then
+            If gcnnMain.RunSql(sbSql.ToString, 0) <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "棚卸ワークの更新に失敗しました"
                 Exit Try
             End If
@@ -828,7 +828,7 @@ Module MDL_D51_001
             ds = New DataSet
             intResult = gcnnMain.ExecuteAdapter(sbSql.ToString(), ds, "")
 
-            If (intResult <> Com01Def.Com01Err.Suc) Then
+            If (intResult <> Com01Def.Com01Err.Ok) Then
                 ' An Inv result is returned as success without assigning PO_ds, so the caller's
                 ' DataSet is left as it was.
                 If (intResult = Com01Def.Com01Err.Inv) Then

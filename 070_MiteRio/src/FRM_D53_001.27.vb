@@ -671,7 +671,7 @@ Partial Public Class FRM_D53_001
             ' Inv (no matching row) maps to 15 with no error text; any other failure returns -255
             ' with a message.
             Select Case com01DBErr
-                Case Com01Def.Com01Err.Suc
+                Case Com01Def.Com01Err.Ok
                     '正常終了
                 Case Com01Def.Com01Err.Inv
                     '該当データなし

@@ -208,7 +208,7 @@ Public Module FK03Seb
 
             rst = FK01.gcnnMain.ExecuteAdapter(SqlStr, ds, "")
 
-            If rst <> Com01Def.Com01Err.Suc Then
+            If rst <> Com01Def.Com01Err.Ok Then
                 If rst = Com01Def.Com01Err.Inv Then
                     OWN_RST = 15
                 Else
@@ -278,7 +278,7 @@ Public Module FK03Seb
 
             rst = FK01.gcnnMain.ExecuteAdapter(SqlStr, ds, "")
 
-            If rst <> Com01Def.Com01Err.Suc Then
+            If rst <> Com01Def.Com01Err.Ok Then
                 If rst = Com01Def.Com01Err.Inv Then
                     OWN_RST = 15
                 Else

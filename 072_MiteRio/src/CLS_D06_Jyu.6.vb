@@ -51,7 +51,7 @@ Partial Public Class CLS_D06_Jyu
                     Exit Function
                 ' iUpdCnt is not checked, so a call that matches no header (count 0) still returns
                 ' 0.
-                Case Com01Def.Com01Err.Success
+                Case Com01Def.Com01Err.Ok
                 Case Else
                     PO_ErrMsg = "受注データヘッダの更新に失敗しました。" & vbCrLf & _
                                  "(受注データヘッダ　データNo[" & PI_JDataNo & "])"
@@ -124,7 +124,7 @@ Partial Public Class CLS_D06_Jyu
                     Exit Function
                 ' As with the delete, an update that matches no header row still counts as
                 ' success.
-                Case Com01Def.Com01Err.Success
+                Case Com01Def.Com01Err.Ok
                 Case Else
                     PO_ErrMsg = "受注データヘッダの更新に失敗しました。" & vbCrLf & _
                                  "(受注データヘッダ　データNo[" & PI_JDataNo & "])"
@@ -217,7 +217,7 @@ Partial Public Class CLS_D06_Jyu
                     PO_ErrMsg = "他で処理中のため、全数出荷済みフラグの更新処理ができませんでした。" & vbCrLf & _
                                  "(受注データヘッダ　データNo[" & PI_JDataNo & "])"
                     Exit Function
-                Case Com01Def.Com01Err.Success
+                Case Com01Def.Com01Err.Ok
                 Case Else
                     PO_ErrMsg = "受注データヘッダの全数出荷済みフラグの更新に失敗しました。" & vbCrLf & _
                                  "(受注データヘッダ　データNo[" & PI_JDataNo & "])"
@@ -397,7 +397,7 @@ Partial Public Class CLS_D06_Jyu
                     PO_ErrMsg = "他で処理中のため、追加処理ができませんでした。" & vbCrLf & _
                                   "(受注データボディ　データNo[" & PI_JDataNo & "]　明細SEQ[" & PI_BdStruct.JMEI_SEQ & "]　行種類フラグ[" & 0 & "])"
                     Exit Function
-                Case Com01Def.Com01Err.Success
+                Case Com01Def.Com01Err.Ok
                     '処理なし
                 Case Else
                     PO_ErrMsg = "受注データボディの追加に失敗しました。" & vbCrLf & _
@@ -577,7 +577,7 @@ Partial Public Class CLS_D06_Jyu
                     PO_ErrMsg = "他で処理中のため、追加処理ができませんでした。" & vbCrLf & _
                                   "(受注データボディ　データNo[" & PI_JDataNo & "]　明細SEQ[" & PI_BdStruct.JMEI_SEQ & "]　行種類フラグ[" & PI_GyoSyuFl & "])"
                     Exit Function
-                Case Com01Def.Com01Err.Success
+                Case Com01Def.Com01Err.Ok
                     '処理なし
                 Case Else
                     PO_ErrMsg = "受注データボディの追加に失敗しました。" & vbCrLf & _

@@ -104,7 +104,7 @@ Partial Public Class CLS_D06_Jyu
 
             objCom = m_Com01.RunSql(SQL.ToString, iRetUpdate)
             Select Case objCom
-                Case Com01Err.ComOK
+                Case Com01Err.Ok
                     If iRetUpdate = 0 Then
                         '既に他で処理されてしまっていた時
                         PO_ErrMsg = "更新データがありませんでした。" & vbCrLf
@@ -238,7 +238,7 @@ Partial Public Class CLS_D06_Jyu
 
             objCom = m_Com01.RunSql(SQL.ToString, iRetUpdate)
             Select Case objCom
-                Case Com01Err.ComOK
+                Case Com01Err.Ok
                     If iRetUpdate = 0 Then
                         '既に他で処理されてしまっていた時
                         PO_ErrMsg = "更新データがありませんでした。" & vbCrLf
@@ -319,7 +319,7 @@ Partial Public Class CLS_D06_Jyu
 
             objCom = m_Com01.RunSql(SQL.ToString, iRetUpdate)
             Select Case objCom
-                Case Com01Err.ComOK
+                Case Com01Err.Ok
                 Case Com01Err.LockErr
                     '他で処理中のためDB登録不可 
                     PO_ErrMsg = "他で処理中のため、更新処理ができませんでした。" & vbCrLf
@@ -391,7 +391,7 @@ Partial Public Class CLS_D06_Jyu
 
             objCom = m_Com01.RunSql(SQL, iRetUpdate)
             Select Case objCom
-                Case Com01Err.ComOK
+                Case Com01Err.Ok
                 Case Com01Err.LockErr
                     PO_ErrMsg = "他で処理中のため、更新処理ができませんでした。"
                     PO_ErrMsg = PO_ErrMsg _
@@ -470,7 +470,7 @@ Partial Public Class CLS_D06_Jyu
 
             objCom = m_Com01.RunSql(SQL, iRetUpdate)
             Select Case objCom
-                Case Com01Err.ComOK
+                Case Com01Err.Ok
                 Case Com01Err.LockErr
                     PO_ErrMsg = "他で処理中のため、更新処理ができませんでした。" & vbCrLf
                     PO_ErrMsg = PO_ErrMsg _

@@ -60,7 +60,7 @@ Partial Public Class CLS_D06_Jyu
 
       'SQL実行
       WW_Com01Err = m_Com01.ExecuteAdapter(WW_SQL, WW_DataSet, "")
-      If (WW_Com01Err = Com01Def.Com01Err.Success) Then
+      If (WW_Com01Err = Com01Def.Com01Err.Ok) Then
       ElseIf (WW_Com01Err = Com01Def.Com01Err.Inv) Then
         ' Inv returns 15 with PO_ErrMsg left empty. Other failures keep -255 and set the message.
         GetOneDenpyo = 15
@@ -213,7 +213,7 @@ Partial Public Class CLS_D06_Jyu
 
       'SQL実行
       WW_Com01Err = m_Com01.ExecuteAdapter(WW_SQL, WW_DataSet, "")
-      If (WW_Com01Err = Com01Def.Com01Err.Success) Then
+      If (WW_Com01Err = Com01Def.Com01Err.Ok) Then
       ElseIf (WW_Com01Err = Com01Def.Com01Err.Inv) Then
         GetDenpyoLst = 15
         Exit Function

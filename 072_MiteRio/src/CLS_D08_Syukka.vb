@@ -273,7 +273,7 @@ Public Class CLS_D08_Syukka
 
             DS = New DataSet
             Err = m_Com01.ExecuteAdapter(strSql, DS)
-            If Err <> Com01Err.NoErr Then
+            If Err <> Com01Err.Ok Then
                 If Err = Com01Err.Inv Then
                     '-----.該当キーなし
                     GetOneDenpyo = 15
@@ -336,7 +336,7 @@ Public Class CLS_D08_Syukka
 
             DS = New DataSet
             Err = m_Com01.ExecuteAdapter(strSql, DS)
-            If Err <> Com01Err.NoErr Then
+            If Err <> Com01Err.Ok Then
                 If Err = Com01Err.Inv Then
                     '-----.該当キーなし
                     GetDenpyoLst = 15
@@ -407,7 +407,7 @@ Public Class CLS_D08_Syukka
 
             DS = New DataSet
             Err = m_Com01.ExecuteAdapter(strSql, DS)
-            If Err <> Com01Err.NoErr Then
+            If Err <> Com01Err.Ok Then
                 If Err = Com01Err.Inv Then
                     '-----.該当キーなし
                     GetDenpyoLst_KensyuArai = 15
@@ -986,7 +986,7 @@ Public Class CLS_D08_Syukka
             End If
 
             If PI_CanCommit = True Then
-                If m_Com01.BeginTrans <> Com01Err.NoErr Then
+                If m_Com01.BeginTrans <> Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
@@ -1132,7 +1132,7 @@ Public Class CLS_D08_Syukka
             End If
 
             If PI_CanCommit = True Then
-                If m_Com01.BeginTrans <> Com01Err.NoErr Then
+                If m_Com01.BeginTrans <> Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
@@ -1247,7 +1247,7 @@ Public Class CLS_D08_Syukka
                 PO_ErrMsg = "他で処理中のため、更新処理ができませんでした。(出荷データ　返却済み数更新)"
                 Exit Try
             Else
-                If Err <> Com01Err.NoErr Then
+                If Err <> Com01Err.Ok Then
                     PO_ErrMsg = "出荷データの更新に失敗しました。(出荷データ　返却済み数更新)"
                     Exit Try
                 End If
@@ -1270,7 +1270,7 @@ Public Class CLS_D08_Syukka
                 PO_ErrMsg = "他で処理中のため、更新処理ができませんでした。(出荷データ　返却済みフラグ更新)"
                 Exit Try
             Else
-                If Err <> Com01Err.NoErr Then
+                If Err <> Com01Err.Ok Then
                     PO_ErrMsg = "出荷データの更新に失敗しました。(出荷データ　返却済みフラグ更新)"
                     Exit Try
                 End If
@@ -1309,7 +1309,7 @@ Public Class CLS_D08_Syukka
                 PO_ErrMsg = "他で処理中のため、更新処理ができませんでした。(出荷データ　返却済日更新)"
                 Exit Try
             Else
-                If Err <> Com01Err.NoErr Then
+                If Err <> Com01Err.Ok Then
                     PO_ErrMsg = "出荷データの更新に失敗しました。(出荷データ　返却済日更新)"
                     Exit Try
                 End If
@@ -1391,7 +1391,7 @@ Public Class CLS_D08_Syukka
                             "(出荷データ　受注データNo[" & PI_JyuHd.JDATA_NO & "]　受注明細SEQ[" & PI_JyuBd.JMEI_SEQ & "])"
                 Exit Try
             Else
-                If Err <> Com01Err.NoErr Then
+                If Err <> Com01Err.Ok Then
                     PO_ErrMsg = "出荷データの更新に失敗しました。" & vbCrLf & _
                                 "(出荷データ　受注データNo[" & PI_JyuHd.JDATA_NO & "]　受注明細SEQ[" & PI_JyuBd.JMEI_SEQ & "])"
                     Exit Try
@@ -1442,7 +1442,7 @@ Public Class CLS_D08_Syukka
                             "(出荷データ　データNo[" & PI_JDataNo & "])"
                 Exit Try
             Else
-                If Err <> Com01Err.NoErr Then
+                If Err <> Com01Err.Ok Then
                     PO_ErrMsg = "出荷データの更新に失敗しました。" & vbCrLf & _
                                 "(出荷データ　データNo[" & PI_JDataNo & "])"
                     Exit Try
@@ -1501,7 +1501,7 @@ Public Class CLS_D08_Syukka
                             "(出荷データ　データNo[" & PI_JDataNo & "])"
                 Exit Try
             Else
-                If Err <> Com01Err.NoErr Then
+                If Err <> Com01Err.Ok Then
                     PO_ErrMsg = "出荷データの更新に失敗しました。" & vbCrLf & _
                                 "(出荷データ　データNo[" & PI_JDataNo & "])"
                     Exit Try
@@ -1620,7 +1620,7 @@ Public Class CLS_D08_Syukka
                 PO_ErrMsg = "他で処理中のため、追加処理ができませんでした。" & vbCrLf & _
                             "(出荷データ　出荷データNo[" & PI_Syukka.SYUKKA_DATA_NO & "]　受注データNo[" & PI_Syukka.JDATA_NO & "]　受注明細SEQ[" & PI_Syukka.JMEI_SEQ & "])"
                 Exit Try
-            ElseIf Err <> Com01Err.NoErr Then
+            ElseIf Err <> Com01Err.Ok Then
                 PO_ErrMsg = "出荷データの追加に失敗しました。" & vbCrLf & _
                             "(出荷データ　出荷データNo[" & PI_Syukka.SYUKKA_DATA_NO & "]　受注データNo[" & PI_Syukka.JDATA_NO & "]　受注明細SEQ[" & PI_Syukka.JMEI_SEQ & "])"
                 Exit Try
@@ -1694,7 +1694,7 @@ Public Class CLS_D08_Syukka
                             "(出荷データ　出荷データNo[" & PI_Syukka.SYUKKA_DATA_NO & "]　受注データNo[" & PI_Syukka.JDATA_NO & "]　受注明細SEQ[" & PI_Syukka.JMEI_SEQ & "])"
                 Exit Try
             Else
-                If Err <> Com01Err.NoErr Then
+                If Err <> Com01Err.Ok Then
                     PO_ErrMsg = "出荷データの更新に失敗しました。" & vbCrLf & _
                                 "(出荷データ　出荷データNo[" & PI_Syukka.SYUKKA_DATA_NO & "]　受注データNo[" & PI_Syukka.JDATA_NO & "]　受注明細SEQ[" & PI_Syukka.JMEI_SEQ & "])"
                     Exit Try
@@ -1747,7 +1747,7 @@ Public Class CLS_D08_Syukka
                             "(出荷データ　出荷データNo[" & PI_SyukkaDataNo & "])"
                 Exit Try
             Else
-                If Err <> Com01Err.NoErr Then
+                If Err <> Com01Err.Ok Then
                     PO_ErrMsg = "出荷データの更新に失敗しました。" & vbCrLf & _
                                 "(出荷データ　出荷データNo[" & PI_SyukkaDataNo & "])"
                     Exit Try
@@ -1801,7 +1801,7 @@ Public Class CLS_D08_Syukka
                             "(倉庫商品累計(レンタル分＆返却分)　受注データNo[" & PI_JDataNo & "])"
                 Exit Try
             Else
-                If Err <> Com01Err.NoErr Then
+                If Err <> Com01Err.Ok Then
                     PO_ErrMsg = "倉庫商品累計の更新に失敗しました。" & vbCrLf & _
                                 "(倉庫商品累計(レンタル分＆返却分)　受注データNo[" & PI_JDataNo & "])"
                     Exit Try
@@ -1868,7 +1868,7 @@ Public Class CLS_D08_Syukka
                             "(倉庫商品累計(レンタル分＆返却分)　受注データNo[" & PI_JDataNo & "])"
                 Exit Try
             Else
-                If Err <> Com01Err.NoErr Then
+                If Err <> Com01Err.Ok Then
                     PO_ErrMsg = "倉庫商品累計の更新に失敗しました。" & vbCrLf & _
                                 "(倉庫商品累計(レンタル分＆返却分)　受注データNo[" & PI_JDataNo & "])"
                     Exit Try

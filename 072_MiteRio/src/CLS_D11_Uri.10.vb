@@ -180,7 +180,7 @@ Partial Public Class CLS_D11_Uri
             ElseIf cErr = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他で処理中のため、追加処理ができませんでした。" & vbCrLf & _
                     "(売上データボディ　データNo[" & PI_DataNo & "]　明細SEQ[" & PI_BdStruct.MEI_SEQ & "]　行種類フラグ[" & CInt(genmGyoSyuFl.Nrm) & "])"
-            ElseIf cErr <> Com01Def.Com01Err.Success Then
+            ElseIf cErr <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "売上データボディの追加に失敗しました。" & vbCrLf & _
                     "(売上データボディ　データNo[" & PI_DataNo & "]　明細SEQ[" & PI_BdStruct.MEI_SEQ & "]　行種類フラグ[" & CInt(genmGyoSyuFl.Nrm) & "])"
             Else
@@ -380,7 +380,7 @@ Partial Public Class CLS_D11_Uri
             ElseIf cErr = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他で処理中のため、追加処理ができませんでした。" & vbCrLf & _
                     "(売上データボディ　データNo[" & PI_DataNo & "]　明細SEQ[" & PI_BdStruct.MEI_SEQ & "]　行種類フラグ[" & CInt(PI_GyoSyuFl) & "])"
-            ElseIf cErr <> Com01Def.Com01Err.Success Then
+            ElseIf cErr <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "売上データボディの追加に失敗しました。" & vbCrLf & _
                    "(売上データボディ　データNo[" & PI_DataNo & "]　明細SEQ[" & PI_BdStruct.MEI_SEQ & "]　行種類フラグ[" & CInt(PI_GyoSyuFl) & "])"
             Else

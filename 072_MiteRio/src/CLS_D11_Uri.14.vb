@@ -104,7 +104,7 @@ Partial Public Class CLS_D11_Uri
                               & "出荷データNo[" & PI_SyukkaDataNo & "])"
                     Return ret
 
-                Case Com01Def.Com01Err.Success
+                Case Com01Def.Com01Err.Ok
                     '正常終了
                 Case Else
                     PO_ErrMsg = "倉庫商品累計の追加に失敗しました。" & vbCrLf _
@@ -153,7 +153,7 @@ Partial Public Class CLS_D11_Uri
                                 & "売上データNo[" & PI_DataNo & "])"
                     Return ret
 
-                Case Com01Def.Com01Err.Success
+                Case Com01Def.Com01Err.Ok
 
                 Case Else
                     PO_ErrMsg = "倉庫商品累計の更新に失敗しました。"
@@ -201,7 +201,7 @@ Partial Public Class CLS_D11_Uri
                                 & "出荷データNo[" & PI_SyukkaDataNo & "])"
                     Return ret
 
-                Case Com01Def.Com01Err.Success
+                Case Com01Def.Com01Err.Ok
 
                 Case Else
                     PO_ErrMsg = "倉庫商品累計の更新に失敗しました。"
@@ -290,7 +290,7 @@ Partial Public Class CLS_D11_Uri
                               & "回収予定日[" & PI_Struct.KAISYU_YMD & "])"
                     Return ret
 
-                Case Com01Def.Com01Err.Success
+                Case Com01Def.Com01Err.Ok
                     '正常終了
                 Case Else
                     PO_ErrMsg = "回収予定データの追加に失敗しました。" & vbCrLf _
@@ -342,7 +342,7 @@ Partial Public Class CLS_D11_Uri
                                 & "請求締日[" & PI_SimeYmd & "])"
                     Return ret
 
-                Case Com01Def.Com01Err.Success
+                Case Com01Def.Com01Err.Ok
                 Case Else
                     PO_ErrMsg = "回収予定データの更新に失敗しました。" & vbCrLf _
                                 & "(回収予定データ　" _
@@ -385,7 +385,7 @@ Partial Public Class CLS_D11_Uri
                                 & "売上データNo[" & PI_DataNo & "])"
                     Return ret
 
-                Case Com01Def.Com01Err.Success
+                Case Com01Def.Com01Err.Ok
                 Case Else
                     PO_ErrMsg = "回収予定データの更新に失敗しました。" & vbCrLf _
                                 & "(回収予定データ　" _
@@ -434,7 +434,7 @@ Partial Public Class CLS_D11_Uri
                                 & "請求締日[" & PI_SimeYmd & "])"
                     Return ret
 
-                Case Com01Def.Com01Err.Success
+                Case Com01Def.Com01Err.Ok
                 Case Else
                     PO_ErrMsg = "回収予定データの更新に失敗しました。" & vbCrLf _
                                 & "(回収予定データ　" _
@@ -488,7 +488,7 @@ Partial Public Class CLS_D11_Uri
                                 & "請求先コード[" & PI_SeqskCd & "])"
                     Return ret
 
-                Case Com01Def.Com01Err.Success
+                Case Com01Def.Com01Err.Ok
                 Case Else
                     PO_ErrMsg = "得意先マスタの更新に失敗しました。" & vbCrLf _
                                 & "(得意先マスタ　" _

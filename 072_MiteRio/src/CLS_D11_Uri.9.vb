@@ -52,7 +52,7 @@ Partial Public Class CLS_D11_Uri
             com01Err = m_Com01.RunSql(sqlstr, lngAfter)
 
             ' エラーの場合 
-            If com01Err <> Com01Def.Com01Err.Success Then
+            If com01Err <> Com01Def.Com01Err.Ok Then
                 ' A lock failure gets its own message so the user can tell a busy row from other
                 ' errors.
                 If com01Err = Com01Def.Com01Err.LockErr Then
@@ -156,7 +156,7 @@ Partial Public Class CLS_D11_Uri
             com01Err = m_Com01.RunSql(sqlstr, lngAfter)
 
             ' エラーの場合 
-            If com01Err <> Com01Def.Com01Err.Success Then
+            If com01Err <> Com01Def.Com01Err.Ok Then
                 If com01Err = Com01Def.Com01Err.LockErr Then
                     PO_ErrMsg = "他で処理中のため、更新処理ができませんでした。" & vbCrLf &
                                 "(受注データボディ　データNo[" & PI_JDataNo & "]　明細SEQ[" & PI_JMeiSeq & "])"
@@ -405,7 +405,7 @@ Partial Public Class CLS_D11_Uri
             com01Err = m_Com01.RunSql(strSQL.ToString, lngAfter)
 
             ' エラーの場合
-            If com01Err <> Com01Def.Com01Err.Success Then
+            If com01Err <> Com01Def.Com01Err.Ok Then
                 ' A duplicate primary key gets its own message, separate from a lock. This case is
                 ' checked only on insert.
                 If com01Err = Com01Def.Com01Err.PrKeyErr Then
@@ -565,7 +565,7 @@ Partial Public Class CLS_D11_Uri
             com01Err = m_Com01.RunSql(strSQL.ToString, lngAfter)
 
             ' エラーの場合 
-            If com01Err <> Com01Def.Com01Err.Success Then
+            If com01Err <> Com01Def.Com01Err.Ok Then
                 If com01Err = Com01Def.Com01Err.LockErr Then
                     PO_ErrMsg = "他で処理中のため、更新処理ができませんでした。" & vbCrLf &
                                     "(売上データヘッダ　データNo[" & PI_HdStruct.DATA_NO & "])"
@@ -640,7 +640,7 @@ Partial Public Class CLS_D11_Uri
             '--------------------------------------------------------
             com01Err = m_Com01.RunSql(sqlstr, lngAfter)
             ' エラーの場合 
-            If com01Err <> Com01Def.Com01Err.Success Then
+            If com01Err <> Com01Def.Com01Err.Ok Then
                 ' Lock errors and other errors get separate messages, just as in the update
                 ' methods.
                 If com01Err = Com01Def.Com01Err.LockErr Then

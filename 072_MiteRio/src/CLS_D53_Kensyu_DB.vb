@@ -110,7 +110,7 @@ Partial Public Class CLS_D53_Kensyu
                 PO_ErrMsg = "他で処理中のため、追加処理ができませんでした。" & vbNewLine &
                             "(倉庫商品累計(滅失)　検収データNo[" & PI_KensyuBd.KENSYU_DATA_NO & "]　検収明細SEQ[" & PI_KensyuBd.KENSYU_MEI_SEQ & "])"
                 Exit Try
-            ElseIf Not (rtn = Com01Def.Com01Err.Success) Then
+            ElseIf Not (rtn = Com01Def.Com01Err.Ok) Then
                 PO_ErrMsg = "倉庫商品累計の追加に失敗しました。" & vbNewLine &
                             "(倉庫商品累計(滅失)　検収データNo[" & PI_KensyuBd.KENSYU_DATA_NO & "]　検収明細SEQ[" & PI_KensyuBd.KENSYU_MEI_SEQ & "])"
                 Exit Try
@@ -218,7 +218,7 @@ Partial Public Class CLS_D53_Kensyu
                 PO_ErrMsg = "他で処理中のため、追加処理ができませんでした。" & vbNewLine &
                             "(倉庫商品累計(全損)　検収データNo[" & PI_KensyuBd.KENSYU_DATA_NO & "]　検収明細SEQ[" & PI_KensyuBd.KENSYU_MEI_SEQ & "])"
                 Exit Try
-            ElseIf Not (rtn = Com01Def.Com01Err.Success) Then
+            ElseIf Not (rtn = Com01Def.Com01Err.Ok) Then
                 PO_ErrMsg = "倉庫商品累計の追加に失敗しました。" & vbNewLine &
                             "(倉庫商品累計(全損)　検収データNo[" & PI_KensyuBd.KENSYU_DATA_NO & "]　検収明細SEQ[" & PI_KensyuBd.KENSYU_MEI_SEQ & "])"
                 Exit Try
@@ -327,7 +327,7 @@ Partial Public Class CLS_D53_Kensyu
                 PO_ErrMsg = "他で処理中のため、追加処理ができませんでした。" & vbNewLine &
                             "(倉庫商品累計(帳簿在庫入庫)　検収データNo[" & PI_HenkData.KENSYU_DATA_NO & "]　検収明細SEQ[" & PI_HenkData.KENSYU_MEI_SEQ & "])"
                 Exit Try
-            ElseIf Not (rtn = Com01Def.Com01Err.Success) Then
+            ElseIf Not (rtn = Com01Def.Com01Err.Ok) Then
                 PO_ErrMsg = "倉庫商品累計の追加に失敗しました。" & vbNewLine &
                             "(倉庫商品累計(帳簿在庫入庫)　検収データNo[" & PI_HenkData.KENSYU_DATA_NO & "]　検収明細SEQ[" & PI_HenkData.KENSYU_MEI_SEQ & "])"
                 Exit Try
@@ -433,7 +433,7 @@ Partial Public Class CLS_D53_Kensyu
                 PO_ErrMsg = "他で処理中のため、追加処理ができませんでした。" & vbNewLine &
                             "(倉庫商品累計(帳簿在庫出庫)　検収データNo[" & PI_HenkData.KENSYU_DATA_NO & "]　検収明細SEQ[" & PI_HenkData.KENSYU_MEI_SEQ & "])"
                 Exit Try
-            ElseIf Not (rtn = Com01Def.Com01Err.Success) Then
+            ElseIf Not (rtn = Com01Def.Com01Err.Ok) Then
                 PO_ErrMsg = "倉庫商品累計の追加に失敗しました。" & vbNewLine &
                             "(倉庫商品累計(帳簿在庫出庫)　検収データNo[" & PI_HenkData.KENSYU_DATA_NO & "]　検収明細SEQ[" & PI_HenkData.KENSYU_MEI_SEQ & "])"
                 Exit Try
@@ -577,7 +577,7 @@ Partial Public Class CLS_D53_Kensyu
                 PO_ErrMsg = "他で処理中のため、追加処理ができませんでした。" & vbNewLine &
                             "(倉庫商品累計(整備分)　検収データNo[" & PI_DataNo & "])"
                 Exit Try
-            ElseIf Not (rtn = Com01Def.Com01Err.Success) Then
+            ElseIf Not (rtn = Com01Def.Com01Err.Ok) Then
                 PO_ErrMsg = "倉庫商品累計の追加に失敗しました。" & vbNewLine &
                             "(倉庫商品累計(整備分)　検収データNo[" & PI_DataNo & "])"
                 Exit Try

@@ -137,7 +137,7 @@ Partial Public Class CLS_M32_Toksk
                 ' start.
                 FncUpdateMyMaster = -115
                 GoTo FncUpdateMyMaster_EXT
-            ElseIf Com01Err <> Com01Def.Com01Err.Success Then
+            ElseIf Com01Err <> Com01Def.Com01Err.Ok Then
                 'エラー
                 PO_ErrMsg = "得意先マスタの更新に失敗しました。"
                 PO_ErrMsg = PO_ErrMsg & "(得意先マスタ　得意先コード[" & PI_Struct.CD & "])"
@@ -210,7 +210,7 @@ FncUpdateMyMaster_EXT:
                 'ロックエラー
                 PO_ErrMsg = "他で処理中のため、更新処理(継続後更新フラグ)ができませんでした。" & vbCrLf & "(得意先マスタ　請求先コード[" & PI_SeqskCd & "])"
                 GoTo Update_M32_TOKSK_SimeKeizokuFl_EXT
-            ElseIf com01Ret <> Com01Def.Com01Err.Success Then
+            ElseIf com01Ret <> Com01Def.Com01Err.Ok Then
                 'エラー
                 PO_ErrMsg = "得意先マスタの更新(継続後更新フラグ)に失敗しました。" & vbCrLf & "(得意先マスタ　請求先コード[" & PI_SeqskCd & "])"
                 GoTo Update_M32_TOKSK_SimeKeizokuFl_EXT
@@ -234,7 +234,7 @@ FncUpdateMyMaster_EXT:
                 'ロックエラー
                 PO_ErrMsg = "他で処理中のため、更新処理(締切後更新フラグ)ができませんでした。" & vbCrLf & "(得意先マスタ　請求先コード[" & PI_SeqskCd & "])"
                 GoTo Update_M32_TOKSK_SimeKeizokuFl_EXT
-            ElseIf com01Ret <> Com01Def.Com01Err.Success Then
+            ElseIf com01Ret <> Com01Def.Com01Err.Ok Then
                 'エラー
                 PO_ErrMsg = "得意先マスタの更新(締切後更新フラグ)に失敗しました。" & vbCrLf & "(得意先マスタ　請求先コード[" & PI_SeqskCd & "])"
                 GoTo Update_M32_TOKSK_SimeKeizokuFl_EXT
@@ -402,7 +402,7 @@ FncSetFromSeqsk_EXT:
             ' one.
             If PI_CanCommit Then
                 Com01Err = m_Com01.BeginTrans()
-                If Com01Err <> Com01Def.Com01Err.Success Then
+                If Com01Err <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     GoTo FncDelete_EXT
                 End If
@@ -448,7 +448,7 @@ FncSetFromSeqsk_EXT:
                 PO_ErrMsg = PO_ErrMsg & "(得意先マスタ　得意先コード[" & PI_Cd & "])"
                 FncDelete = -115
                 GoTo FncDelete_EXT
-            ElseIf Com01Err <> Com01Def.Com01Err.Success Then
+            ElseIf Com01Err <> Com01Def.Com01Err.Ok Then
                 'エラー
                 PO_ErrMsg = "得意先マスタの更新に失敗しました。"
                 PO_ErrMsg = PO_ErrMsg & "(得意先マスタ　得意先コード[" & PI_Cd & "])"

@@ -145,7 +145,7 @@ Public Class CLS_M71_SeibiTnk
             comErr = m_Com01.ExecuteAdapter(strSql, ds, "")
 
             ' Codes below Success are failures. Inv is not treated as an error here.
-            If comErr < Com01Def.Com01Err.Success Then
+            If comErr < Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "整備単価マスタの読み込みに失敗しました。"
                 Exit Try
             ElseIf comErr = Com01Def.Com01Err.Inv Then
@@ -248,7 +248,7 @@ Public Class CLS_M71_SeibiTnk
 
             comErr = m_Com01.ExecuteAdapter(strSql, PO_Ds, PI_TableNm)
 
-            If comErr < Com01Def.Com01Err.Success Then
+            If comErr < Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "整備単価マスタの読み込みに失敗しました。"
                 Exit Try
             ElseIf comErr = Com01Def.Com01Err.Inv Then
@@ -367,7 +367,7 @@ Public Class CLS_M71_SeibiTnk
             ' commits nor rolls back.
             If PI_CanCommit = True Then
                 comErr = m_Com01.BeginTrans()
-                If comErr <> Com01Def.Com01Err.Success Then
+                If comErr <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 Else
@@ -407,7 +407,7 @@ Public Class CLS_M71_SeibiTnk
                     PO_ErrMsg &= "(整備単価マスタ" & ChrW(&H3000) & "整備分類コード[" & PI_SeibiBnrCd & "])"
                     lngFncRtn = -115
                     Exit Try
-                Case Com01Def.Com01Err.Success
+                Case Com01Def.Com01Err.Ok
                 Case Else
                     PO_ErrMsg = "整備単価マスタの更新に失敗しました。"
                     PO_ErrMsg &= "(整備単価マスタ" & ChrW(&H3000) & "整備分類コード[" & PI_SeibiBnrCd & "])"
@@ -462,7 +462,7 @@ Public Class CLS_M71_SeibiTnk
                             PO_ErrMsg &= "(整備単価マスタ" & ChrW(&H3000) & "整備名[" & PI_StructList(i).SEIBI_NM & "])"
                             lngFncRtn = -115
                             Exit Try
-                        Case Com01Def.Com01Err.Success
+                        Case Com01Def.Com01Err.Ok
                             '成功
                         Case Else
                             PO_ErrMsg = "整備単価マスタの追加に失敗しました。"
@@ -534,7 +534,7 @@ Public Class CLS_M71_SeibiTnk
                     PO_ErrMsg = "他の端末または他の処理で処理中のため更新できません。"
                     PO_ErrMsg &= "(整備単価マスタ" & ChrW(&H3000) & "整備分類コード[" & PI_SeibiBnrCd & "])"
                     Exit Try
-                Case Com01Def.Com01Err.Success
+                Case Com01Def.Com01Err.Ok
                 Case Com01Def.Com01Err.Inv
                     lngFncRtn = -150
                     Exit Try

@@ -68,7 +68,7 @@ Partial Public Module FK23Uri
 
             DsTran = New DataSet
             cnError = gcnnMain.ExecuteAdapter(strSQL.ToString, DsTran, "")
-            If cnError <> Com01Def.Com01Err.Suc Then
+            If cnError <> Com01Def.Com01Err.Ok Then
                 ' An Inv result is returned as success, with the info left at its initialized
                 ' values.
                 If cnError = Com01Def.Com01Err.Inv Then
@@ -269,7 +269,7 @@ Partial Public Module FK23Uri
                             strSvrTime = gcnnMain.GetSvrTime(False)
 
                             'ここからトランザクション
-                            If gcnnMain.BeginTrans() <> Com01Def.Com01Err.Suc Then
+                            If gcnnMain.BeginTrans() <> Com01Def.Com01Err.Ok Then
                                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                                 Exit Try
                             End If

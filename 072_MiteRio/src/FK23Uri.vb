@@ -367,7 +367,7 @@ PROC_EXIT:
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、全件削除処理ができませんでした。" & vbCrLf & _
                                 "(自動継続処理ワーク)"
                     Exit Try
-                Case Com01Def.Com01Err.NoErr
+                Case Com01Def.Com01Err.Ok
                 Case Else
                     '失敗
                     PO_ErrMsg = "自動継続処理ワークの全件削除に失敗しました。"
@@ -474,7 +474,7 @@ PROC_EXIT:
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbCrLf & _
                                 "(自動継続処理ワーク)"
                     Exit Try
-                Case Com01Def.Com01Err.NoErr
+                Case Com01Def.Com01Err.Ok
                 Case Else
                     '失敗
                     PO_ErrMsg = "自動継続処理ワークの追加に失敗しました。" & vbCrLf & _
@@ -702,7 +702,7 @@ PROC_EXIT:
                     'ロックエラー
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。(自動継続処理ワーク)"
                     Exit Try
-                Case Com01Def.Com01Err.NoErr
+                Case Com01Def.Com01Err.Ok
                 Case Else
                     '失敗
                     PO_ErrMsg = "自動継続処理ワークの更新に失敗しました。"

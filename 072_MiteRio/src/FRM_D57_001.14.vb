@@ -289,7 +289,7 @@ Partial Public Class FRM_D57_001
             Select Case gcnnMain.ExecuteAdapter(strSQL, dsData, "")
                 Case Com01Def.Com01Err.Inv
                     IRet = FKCom.RET_SUCCESS_BUT_CYUDAN
-                Case Com01Def.Com01Err.Successful
+                Case Com01Def.Com01Err.Ok
                     IRet = FKCom.RET_SUCCESS
                 Case Else
                     PO_ErrMsg = "起動PGテーブルの読み込みに失敗しました。"

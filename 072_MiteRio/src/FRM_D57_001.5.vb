@@ -53,7 +53,7 @@ Partial Public Class FRM_D57_001
             com01Error = FK01.gcnnMain.ExecuteAdapter(Mstquery, MstDs, "")
 
             'if Not(項目スキップテーブルの取得が成功 or データなし) Then
-            If com01Error <> Com01Def.Com01Err.Suc Then
+            If com01Error <> Com01Def.Com01Err.Ok Then
                 ' Inv is treated like success. The function returns 0 and no field is changed.
                 If com01Error = Com01Def.Com01Err.Inv Then
                     Return 0

@@ -178,7 +178,7 @@ Partial Public Class FRM_FK02_001
             iRet = FK01.gcnnMain.ExecuteAdapter(strSql, m_ds, "")
             ' Any result other than Suc or Inv is reported as a read failure. The rows are read
             ' from m_ds, which ExecuteAdapter fills.
-            If iRet <> Com01Def.Com01Err.Suc And iRet <> Com01Def.Com01Err.Inv Then
+            If iRet <> Com01Def.Com01Err.Ok And iRet <> Com01Def.Com01Err.Inv Then
                 errMsg = "得意先・現場マスタの読み込みに失敗しました。"
             End If
 
@@ -279,7 +279,7 @@ Partial Public Class FRM_FK02_001
 
 
             iRet = FK01.gcnnMain.ExecuteAdapter(strSql, m_ds, "")
-            If iRet <> Com01Def.Com01Err.Suc And iRet <> Com01Def.Com01Err.Inv Then
+            If iRet <> Com01Def.Com01Err.Ok And iRet <> Com01Def.Com01Err.Inv Then
                 errMsg = "得意先マスタの読み込みに失敗しました。（請求先取得）"
             End If
 
@@ -389,7 +389,7 @@ Partial Public Class FRM_FK02_001
             End If
 
             iRet = FK01.gcnnMain.ExecuteAdapter(strSql, m_ds, "")
-            If iRet <> Com01Def.Com01Err.Suc And iRet <> Com01Def.Com01Err.Inv Then
+            If iRet <> Com01Def.Com01Err.Ok And iRet <> Com01Def.Com01Err.Inv Then
                 errMsg = "現場マスタの読み込みに失敗しました。"
             End If
 
@@ -485,7 +485,7 @@ Partial Public Class FRM_FK02_001
             End If
 
             iRet = FK01.gcnnMain.ExecuteAdapter(strSql, m_ds, "")
-            If iRet <> Com01Def.Com01Err.Suc And iRet <> Com01Def.Com01Err.Inv Then
+            If iRet <> Com01Def.Com01Err.Ok And iRet <> Com01Def.Com01Err.Inv Then
                 errMsg = "仕入先マスタの読み込みに失敗しました。"
             End If
 
@@ -585,7 +585,7 @@ Partial Public Class FRM_FK02_001
             End If
 
             iRet = FK01.gcnnMain.ExecuteAdapter(strSql, m_ds, "")
-            If iRet <> Com01Def.Com01Err.Suc And iRet <> Com01Def.Com01Err.Inv Then
+            If iRet <> Com01Def.Com01Err.Ok And iRet <> Com01Def.Com01Err.Inv Then
                 errMsg = "仕入先マスタの読み込みに失敗しました。（支払先取得）"
             End If
 

@@ -136,7 +136,7 @@ Partial Public Class FRM_FK02_001
 
             ' Only results other than Suc and Inv are reported. Inv is not treated as a failure,
             ' so no message is shown for it.
-            If strA <> Com01Def.Com01Err.Suc And strA <> Com01Def.Com01Err.Inv Then
+            If strA <> Com01Def.Com01Err.Ok And strA <> Com01Def.Com01Err.Inv Then
                 strMsg = "納入先マスタの読み込みに失敗しました。"
             End If
         Catch ex As Exception
@@ -320,7 +320,7 @@ Partial Public Class FRM_FK02_001
 
             strA = FK01.gcnnMain.ExecuteAdapter(strSql, m_ds, "")
 
-            If strA <> Com01Def.Com01Err.Suc And strA <> Com01Def.Com01Err.Inv Then
+            If strA <> Com01Def.Com01Err.Ok And strA <> Com01Def.Com01Err.Inv Then
                 strMsg = "商品マスタの読み込みに失敗しました。"
                 ' Exit Sub still runs the Finally block, so the message is shown. The multi-entry
                 ' table is not created on this call.
@@ -412,7 +412,7 @@ Partial Public Class FRM_FK02_001
 
             strA = FK01.gcnnMain.ExecuteAdapter(strSql, m_ds, "")
 
-            If strA <> Com01Def.Com01Err.Suc And strA <> Com01Def.Com01Err.Inv Then
+            If strA <> Com01Def.Com01Err.Ok And strA <> Com01Def.Com01Err.Inv Then
                 strMsg = "口座マスタの読み込みに失敗しました。"
             End If
         Catch ex As Exception
@@ -504,7 +504,7 @@ Partial Public Class FRM_FK02_001
 
             strA = FK01.gcnnMain.ExecuteAdapter(strSql, m_ds, "")
 
-            If strA <> Com01Def.Com01Err.Suc And strA <> Com01Def.Com01Err.Inv Then
+            If strA <> Com01Def.Com01Err.Ok And strA <> Com01Def.Com01Err.Inv Then
                 strMsg = "口座マスタの読み込みに失敗しました。"
             End If
         Catch ex As Exception

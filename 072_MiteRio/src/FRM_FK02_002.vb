@@ -514,7 +514,7 @@ Public Class FRM_FK02_002
             ' own ORDER BY and must expose the TN alias named here. Inv is accepted together with
             ' Suc. Any other result is reported as a read failure and the grid stays empty.
             Dim rtn As Com01Def.Com01Err = FK01.gcnnMain.ExecuteAdapter(FK02.gstrFK02_Sql & " ORDER BY TN.TAN_CD ", m_ds, "")
-            If rtn <> Com01Def.Com01Err.Suc And rtn <> Com01Def.Com01Err.Inv Then
+            If rtn <> Com01Def.Com01Err.Ok And rtn <> Com01Def.Com01Err.Inv Then
                 strPO_ErrMsg = "担当者マスタの読み込みに失敗しました。"
                 Exit Try
             End If
@@ -589,7 +589,7 @@ ExitProc:
 
         Try
             Dim rtn As Com01Def.Com01Err = FK01.gcnnMain.ExecuteAdapter(FK02.gstrFK02_Sql & " ORDER BY BUKA_CD ", m_ds, "")
-            If rtn <> Com01Def.Com01Err.Suc And rtn <> Com01Def.Com01Err.Inv Then
+            If rtn <> Com01Def.Com01Err.Ok And rtn <> Com01Def.Com01Err.Inv Then
                 strPO_ErrMsg = "部課マスタの読み込みに失敗しました。"
                 Exit Try
             End If
@@ -645,7 +645,7 @@ ExitProc:
 
         Try
             Dim rtn As Com01Def.Com01Err = FK01.gcnnMain.ExecuteAdapter(FK02.gstrFK02_Sql & " ORDER BY JIGYOU_CD ", m_ds, "")
-            If rtn <> Com01Def.Com01Err.Suc And rtn <> Com01Def.Com01Err.Inv Then
+            If rtn <> Com01Def.Com01Err.Ok And rtn <> Com01Def.Com01Err.Inv Then
                 strPO_ErrMsg = "事業所マスタの読み込みに失敗しました。"
                 Exit Try
             End If
@@ -702,7 +702,7 @@ ExitProc:
         Try
             ' As in SearchTanto, the base query must use the SO alias that this ORDER BY names.
             Dim rtn As Com01Def.Com01Err = FK01.gcnnMain.ExecuteAdapter(FK02.gstrFK02_Sql & " ORDER BY SO.SOUKO_CD ", m_ds, "")
-            If rtn <> Com01Def.Com01Err.Suc And rtn <> Com01Def.Com01Err.Inv Then
+            If rtn <> Com01Def.Com01Err.Ok And rtn <> Com01Def.Com01Err.Inv Then
                 strPO_ErrMsg = "倉庫マスタの読み込みに失敗しました。"
                 Exit Try
             End If
@@ -758,7 +758,7 @@ ExitProc:
 
         Try
             Dim rtn As Com01Def.Com01Err = FK01.gcnnMain.ExecuteAdapter(FK02.gstrFK02_Sql & " ORDER BY TOKSK_BNR_CD ", m_ds, "")
-            If rtn <> Com01Def.Com01Err.Suc And rtn <> Com01Def.Com01Err.Inv Then
+            If rtn <> Com01Def.Com01Err.Ok And rtn <> Com01Def.Com01Err.Inv Then
                 strPO_ErrMsg = "得意先分類マスタの読み込みに失敗しました。"
                 Exit Try
             End If
@@ -813,7 +813,7 @@ ExitProc:
 
         Try
             Dim rtn As Com01Def.Com01Err = FK01.gcnnMain.ExecuteAdapter(FK02.gstrFK02_Sql & " ORDER BY SIRSK_BNR_CD ", m_ds, "")
-            If rtn <> Com01Def.Com01Err.Suc And rtn <> Com01Def.Com01Err.Inv Then
+            If rtn <> Com01Def.Com01Err.Ok And rtn <> Com01Def.Com01Err.Inv Then
                 strPO_ErrMsg = "仕入先分類マスタの読み込みに失敗しました。"
                 Exit Try
             End If
@@ -872,7 +872,7 @@ ExitProc:
 
         Try
             Dim rtn As Com01Def.Com01Err = FK01.gcnnMain.ExecuteAdapter(FK02.gstrFK02_Sql & " ORDER BY HIN_BNR_CD ", m_ds, "")
-            If rtn <> Com01Def.Com01Err.Suc And rtn <> Com01Def.Com01Err.Inv Then
+            If rtn <> Com01Def.Com01Err.Ok And rtn <> Com01Def.Com01Err.Inv Then
                 strPO_ErrMsg = "商品分類マスタの読み込みに失敗しました。"
                 Exit Try
             End If
@@ -927,7 +927,7 @@ ExitProc:
 
         Try
             Dim rtn As Com01Def.Com01Err = FK01.gcnnMain.ExecuteAdapter(FK02.gstrFK02_Sql & " ORDER BY KAISYU_CD ", m_ds, "")
-            If rtn <> Com01Def.Com01Err.Suc And rtn <> Com01Def.Com01Err.Inv Then
+            If rtn <> Com01Def.Com01Err.Ok And rtn <> Com01Def.Com01Err.Inv Then
                 strPO_ErrMsg = "回収方法マスタの読み込みに失敗しました。"
                 Exit Try
             End If
@@ -982,7 +982,7 @@ ExitProc:
 
         Try
             Dim rtn As Com01Def.Com01Err = FK01.gcnnMain.ExecuteAdapter(FK02.gstrFK02_Sql & " ORDER BY MITTEKI_CD ", m_ds, "")
-            If rtn <> Com01Def.Com01Err.Suc And rtn <> Com01Def.Com01Err.Inv Then
+            If rtn <> Com01Def.Com01Err.Ok And rtn <> Com01Def.Com01Err.Inv Then
                 strPO_ErrMsg = "見積摘要マスタの読み込みに失敗しました。"
                 Exit Try
             End If
@@ -1037,7 +1037,7 @@ ExitProc:
 
         Try
             Dim rtn As Com01Def.Com01Err = FK01.gcnnMain.ExecuteAdapter(FK02.gstrFK02_Sql & " ORDER BY SEIBI_BNR_CD ", m_ds, "")
-            If rtn <> Com01Def.Com01Err.Suc And rtn <> Com01Def.Com01Err.Inv Then
+            If rtn <> Com01Def.Com01Err.Ok And rtn <> Com01Def.Com01Err.Inv Then
                 strPO_ErrMsg = "整備分類マスタの読み込みに失敗しました。"
                 Exit Try
             End If
@@ -1097,7 +1097,7 @@ ExitProc:
 
         Try
             Dim rtn As Com01Def.Com01Err = FK01.gcnnMain.ExecuteAdapter(FK02.gstrFK02_Sql & " ORDER BY KANRI_NO ", m_ds, "")
-            If rtn <> Com01Def.Com01Err.Suc And rtn <> Com01Def.Com01Err.Inv Then
+            If rtn <> Com01Def.Com01Err.Ok And rtn <> Com01Def.Com01Err.Inv Then
                 strPO_ErrMsg = "単品マスタの読み込みに失敗しました。"
                 Exit Try
             End If

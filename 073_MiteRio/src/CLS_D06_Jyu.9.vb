@@ -22,6 +22,27 @@ Partial Public Class CLS_D06_Jyu
         ''' Call this before use. A plain New leaves strings as Nothing, CNTER at 0 and
         ''' YUKO_ZAIKO_LISTINDEX at 0, not the values set here.
         ''' </summary>
+        Dim TANI_NM As String
+        Dim HAIT_KBN As String
+        Dim HENK_KBN As String
+        Dim HENK_YMD As String
+        Dim TUKISU As Decimal
+        Dim NISSU As Decimal
+        Dim HOSYO_NISSU As Integer
+        Dim IDLE_VALID_FL As FKDef.genmIdleValidKbn
+        Dim KihonLine As gtypJyuBd2
+        Dim SyukkaSur As Decimal
+        Dim Hin_HIN_NM As String
+        Dim Hin_JISYA_TASYA_FL As FKDef.genmJisyaTasyaFl
+        Dim Hin_HOSYO_NISSU As Integer
+        Dim Hin_HGEN_TNK_NUKI As Decimal                        ' 20120211 標準原価調整 標準原価(本体/税抜)
+        Dim Hin_HGEN_TNK_NUKI_RENT As Decimal                   ' 20120216 標準原価調整 標準原価(レンタル料)
+        Dim Hin_HGEN_TNK_NUKI_HI As Decimal                     ' 20120211 標準原価調整 標準原価(日割り)
+        Dim Hin_HGEN_TNK_NUKI_TUKI As Decimal
+        Dim Hin_HURI_TNK_NUKI_KIHON As Decimal
+        Dim Hin_MESSON_TNK_NUKI As Decimal
+        Dim Hin_MESSON_GEN_TNK_NUKI As Decimal
+        Dim Hin_TANPIN_FL As Boolean
         Public Sub Initialize()
             DelChk = False
             JMEI_SEQ = 0
@@ -216,6 +237,21 @@ Partial Public Class CLS_D06_Jyu
         ''' Call this before adding lines. Without it Bd and HikiateZaiko are Nothing and any Add
         ''' call on them fails.
         ''' </summary>
+        Dim START_YMD As String             '運搬開始時間 ※汎用フィールド2(H)
+        Dim HAIT_YMD As String              '運搬終了時間 ※汎用フィールド3(H)
+        Dim HAIT_TIME As String             '引渡時間 ※変更許可日 ※汎用フィールド4(H)
+        Dim SIME_YMD_FL As genmSimeYmdFl    '締日連動フラグ
+        Dim SIME_YMD_FIRST As String        '最初の請求日付
+        Dim GENBA_CD As String
+        Dim GENBA_NM1 As String
+        Dim GENBA_NM2 As String
+        Dim TEKI_NM As String
+        Dim TOTAL_KIN As Decimal
+        Dim LINE_CNT As Integer
+        Dim M32_CNTER As Integer                ' 見積日連動M32Cnter    20220121 add
+        Dim M32_TAN_CD As String
+        Dim M32_KNG_HSU_FL As genmKngHsuFl
+        Dim M32_TAX_HSU_FL As genmTaxHsuFl
         Public Sub Initialize()
             KAISYA_CD = ""
             JDATA_NO = 0
@@ -322,6 +358,7 @@ Partial Public Class CLS_D06_Jyu
         Public OrderBy As String
         Public Trk_Ymd_Fr As String
         Public Trk_Ymd_To As String
+        Dim GenbaCd As String
         Public Sub Initialize()
             DataNo_Fr = 0
             DataNo_To = 0

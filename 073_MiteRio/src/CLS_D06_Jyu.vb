@@ -90,7 +90,7 @@ Partial Public Class CLS_D06_Jyu
                 Exit Try
             End If
 
-            If objErrcls <> Com01Def.Com01Err.Suc Then
+            If objErrcls <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "有効在庫テーブルの読み込みに失敗しました"
                 Exit Try
             End If
@@ -199,7 +199,7 @@ Partial Public Class CLS_D06_Jyu
                 Exit Try
             End If
 
-            If objErrcls <> Com01Def.Com01Err.Suc Then
+            If objErrcls <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "受注データの読み込みに失敗しました。"
                 Exit Try
             End If
@@ -279,7 +279,7 @@ Partial Public Class CLS_D06_Jyu
                 Exit Try
             End If
 
-            If objErrcls <> Com01Def.Com01Err.Suc Then
+            If objErrcls <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "受注データの読み込みに失敗しました。"
                 Exit Try
             End If
@@ -329,4 +329,235 @@ Partial Public Class CLS_D06_Jyu
 
     End Function
 
+    ' Merged from 072_MiteRio/src/CLS_D06_Jyu.5.vb, 072_MiteRio/src/CLS_D06_Jyu.6.vb, 072_MiteRio/src/CLS_D06_Jyu.7.vb: members that callers use and this copy lacks.
+    Public Function Update_D06_JYU_HD_Cnter(PI_KaisyaCd As String, PI_JDataNo As Integer _
+                                        , ByRef PO_ErrMsg As String) As Integer
+
+        ' rtn stays -255 unless exactly the ok path is reached; zero matched rows also fail.
+        Dim rtn As Integer = -255
+
+        Try
+            PO_ErrMsg = ""
+
+            '更新SQL
+            Dim sqlStr As String = ""
+            Dim powerSave As Integer
+
+            '更新
+            Dim err As Com01Def.Com01Err
+            sqlStr &= "UPDATE D06_JYU_HD SET "
+            ' Bumping CNTER makes any session that read the old value fail the PI_OldCnter compare
+            ' in Lock_D06_JYU_HD with -100.
+            sqlStr &= " CNTER = (CNTER + 1) "
+            sqlStr &= "WHERE "
+            sqlStr &= " JDATA_NO = " & PI_JDataNo & " AND "
+            sqlStr &= " KAISYA_CD = '" & QuoteSqlText(PI_KaisyaCd) & "' "
+            err = m_Com01.RunSql(sqlStr, powerSave)
+            If err = Com01Def.Com01Err.LockErr Then
+                '更新エラー:Locked
+                PO_ErrMsg = "他で処理中のため、更新処理ができませんでした。" & vbCrLf & _
+                            "(受注データヘッダ　データNo[" & PI_JDataNo & "])"
+                Exit Try
+            ElseIf err <> Com01Def.Com01Err.Ok Then
+                '更新エラー:Err
+                PO_ErrMsg = "受注データヘッダの更新に失敗しました。" & vbCrLf & _
+                            "(受注データヘッダ　データNo[" & PI_JDataNo & "])"
+                Exit Try
+            ElseIf powerSave = 0 Then
+                '更新・・・件数0
+                PO_ErrMsg = "更新データがありませんでした。" & vbCrLf & _
+                            "(受注データヘッダ　データNo[" & PI_JDataNo & "])"
+                Exit Try
+            End If
+            rtn = 0
+
+        Catch ex As Exception
+            Dim sf As StackFrame = New StackTrace().GetFrame(0)
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & _
+                        sf.GetMethod.ReflectedType.ToString & vbCrLf & _
+                        sf.GetMethod.Name
+        End Try
+
+        Return rtn
+    End Function
+    Public Function Update_D06_JYU_HD_SyukkaAllFl_Mi(ByVal PI_KaisyaCd As String, _
+                                                     ByVal PI_JDataNo As Integer, _
+                                                     ByVal PI_MntYmd As String, _
+                                                     ByRef PO_ErrMsg As String) As Integer
+
+        '返り値初期化
+        Update_D06_JYU_HD_SyukkaAllFl_Mi = -255
+        ' Sets the flag to 0 unconditionally without reading the lines.
+        ' Update_D06_JYU_HD_SyukkaAllFl is the variant that derives the flag from D07_JYU_BD.
+        Try
+            'エラーメッセージをクリア
+            PO_ErrMsg = ""
+
+            '**************************************************
+            'データ更新処理
+            '**************************************************
+            '変数宣言
+            Dim SQL As New System.Text.StringBuilder
+                                    'SQL
+            Dim ErrNo As Integer    '関数戻り
+            Dim iUpdCnt As Integer  '処理済みカウント
+            '作成済SQL文削除
+            SQL.Length = 0
+            SQL.AppendLine("UPDATE D06_JYU_HD SET ")
+            SQL.AppendLine(" SYUKKA_ALL_FL = 0, ")
+            SQL.AppendLine(" MNT_PG_ID = 'D57', ")
+            ' Terminal name and input user come from the globals gstrTanmatuName and gstrInpMan,
+            ' not from parameters, so they must be set before the call.
+            SQL.AppendLine(" MNT_PC_NM = '" & Com06.Com06_ForSql(gstrTanmatuName, False) & "', ")
+            SQL.AppendLine(" MNT_YMD = '" & Com06.Com06_ForSql(PI_MntYmd, False) & "', ")
+            SQL.AppendLine(" CHG_YMD = '" & Com06.Com06_ForSql(PI_MntYmd, False) & "', ")
+            SQL.AppendLine(" INPMAN = '" & Com06.Com06_ForSql(gstrInpMan, False) & "' ")
+            SQL.AppendLine("WHERE ")
+            SQL.AppendLine(" JDATA_NO = " & PI_JDataNo & " AND ")
+            SQL.AppendLine(" KAISYA_CD = '" & Com06.Com06_ForSql(PI_KaisyaCd, False) & "' ")
+            'SQL実行
+            Select Case m_Com01.RunSql(SQL.ToString(), iUpdCnt)
+                Case Com01Def.Com01Err.LockErr
+                    PO_ErrMsg = "他で処理中のため、更新処理ができませんでした。" & vbCrLf & _
+                                 "(受注データヘッダ　データNo[" & PI_JDataNo & "])"
+                    Exit Function
+                ' As with the delete, an update that matches no header row still counts as
+                ' success.
+                Case Com01Def.Com01Err.Ok
+                Case Else
+                    PO_ErrMsg = "受注データヘッダの更新に失敗しました。" & vbCrLf & _
+                                 "(受注データヘッダ　データNo[" & PI_JDataNo & "])"
+                    Exit Function
+            End Select
+
+            '返り値に正常終了をセット
+            Update_D06_JYU_HD_SyukkaAllFl_Mi = 0
+        Catch ex As Exception
+            Dim st As New StackTrace()
+            Dim sf As StackFrame = st.GetFrame(0)
+            Dim sCurMedName As String = sf.GetMethod.ReflectedType.ToString & vbCrLf & sf.GetMethod.Name()
+
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & sCurMedName
+        End Try
+    End Function
+    Public Function Update_D07_JYU_BD_AllMinou _
+         (ByVal PI_KaisyaCd As String, _
+          ByVal PI_JDataNo As Integer, _
+          ByVal PI_MntYmd As String, _
+          ByRef PO_ErrMsg As String) As Integer
+        '************************************************************************************************
+        '* 機能　:全ての行を未納にする処理
+        '* 引数　:
+        '*         I/ PI_KaisyaCd      会社コード
+        '*         I/ PI_JDataNo       データNo
+        '*         I/ PI_MntYmd        メンテ日付
+        '*         O/ PO_ErrMsg(ref)   エラーメッセージ
+        '* 戻値　: 0=正常 <>0=異常
+        '************************************************************************************************
+        Dim objCom As Com01Def.Com01Err     'Com01Err定義値
+        Dim iRetUpdate As Integer           '更新結果
+
+        Update_D07_JYU_BD_AllMinou = FK01.FUNCTION_ERR
+        Dim SQL As New StringBuilder
+
+        Try
+            PO_ErrMsg = ""
+
+            '-----------------------------------------------------------------------
+            '受注データボディTBL の出荷フラグを未納にする
+            '-----------------------------------------------------------------------
+            SQL.Length = 0
+            SQL.AppendLine("UPDATE D07_JYU_BD SET ")
+            SQL.AppendLine(" SYUKKA_FL = 0, ")
+            SQL.AppendLine(" MNT_PG_ID = '" & FK01.FORMID_D57 & "', ")
+            SQL.AppendLine(" MNT_PC_NM = '" & gstrTanmatuName & "', ")
+            SQL.AppendLine(" MNT_YMD = '" & PI_MntYmd & "', ")
+            SQL.AppendLine(" CHG_YMD = '" & PI_MntYmd & "', ")
+            SQL.AppendLine(" INPMAN = '" & FK01.gstrInpMan & "', ")
+            SQL.AppendLine(" CNTER = (CNTER + 1) ")
+
+            SQL.AppendLine("WHERE ")
+            SQL.AppendLine(" JDATA_NO = " & PI_JDataNo & " AND ")
+            SQL.AppendLine(" KAISYA_CD = '" & PI_KaisyaCd & "' ")
+
+            objCom = m_Com01.RunSql(SQL.ToString, iRetUpdate)
+            Select Case objCom
+                Case Com01Err.Ok
+                Case Com01Err.LockErr
+                    '他で処理中のためDB登録不可 
+                    PO_ErrMsg = "他で処理中のため、更新処理ができませんでした。" & vbCrLf
+                    PO_ErrMsg = PO_ErrMsg _
+                              & "(受注データボディ　データNo[" _
+                              & PI_JDataNo & "])"
+                    Exit Try
+                Case Else
+                    PO_ErrMsg = "受注データボディの更新に失敗しました。" & vbCrLf
+                    PO_ErrMsg = PO_ErrMsg _
+                              & "(受注データボディ　データNo[" _
+                              & PI_JDataNo & "])"
+                    Exit Try
+            End Select
+
+
+            Update_D07_JYU_BD_AllMinou = FK01.FUNCTION_OK
+
+        Catch ex As Exception
+            Dim currentMethod As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & currentMethod.GetMethod().ReflectedType.ToString & vbCrLf & currentMethod.GetMethod.Name
+        End Try
+
+    End Function
+    ' Merged from 072_MiteRio/src/CLS_D06_Jyu.8.vb: members that callers use and this copy lacks.
+    Public Structure gtypJyuBd2
+        ''' <summary>
+        ''' This is the only flag in this structure; Initialize sets it to False.
+        ''' </summary>
+        Dim ExistLine As Boolean
+
+        Dim KAZEI_CD As String
+        Dim KAZEI_RM As String
+        Dim ZEIRIT As Integer
+        Dim TANKA As Decimal
+        Dim KIN As Decimal
+        Dim ZEIOFF As Decimal
+        Dim ZEI As Decimal
+        Dim IKKATUZEI As Decimal
+        Dim GENTANKA As Decimal
+        Dim GENKA As Decimal
+        Dim GEN_ZEIOFF As Decimal
+        Dim GEN_ZEI As Decimal
+
+        Dim CNTER As Integer
+
+        Dim KousinSiji As enmKouSiji
+
+        ''' <summary>
+        ''' Sets empty strings, zero amounts, CNTER -1 and KousinSiji Skip, which a newly declared
+        ''' structure would not have.
+        ''' </summary>
+        Public Sub Initialize()
+
+            ExistLine = False
+
+            KAZEI_CD = ""
+            KAZEI_RM = ""
+            ZEIRIT = 0
+            TANKA = 0
+            KIN = 0
+            ZEIOFF = 0
+            ZEI = 0
+            IKKATUZEI = 0
+            GENTANKA = 0
+            GENKA = 0
+            GEN_ZEIOFF = 0
+            GEN_ZEI = 0
+
+            ' CLng(-1) is narrowed back to Integer under Option Strict Off, so the stored value is
+            ' -1.
+            CNTER = CLng(-1)
+
+            KousinSiji = enmKouSiji.Skip
+
+        End Sub
+    End Structure
 End Class

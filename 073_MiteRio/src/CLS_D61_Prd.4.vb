@@ -135,7 +135,7 @@ Partial Public Class CLS_D61_Prd
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbCrLf & _
                                 "(生産データヘッダ　データNo[" & PI_HdStruct.DATA_NO & "])"
                     GoTo Exit_Insert_D61_PRD_HD
-                Case Com01Def.Com01Err.Sucsess
+                Case Com01Def.Com01Err.Ok
                 Case Else
                     '失敗
                     PO_ErrMsg = "生産データヘッダの追加に失敗しました。" & vbCrLf & _
@@ -237,7 +237,7 @@ Exit_Insert_D61_PRD_HD:
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf & _
                                 "(生産データヘッダ　データNo[" & PI_HdStruct.DATA_NO & "])"
                     GoTo Exit_Update_D61_PRD_HD
-                Case Com01Def.Com01Err.Sucsess
+                Case Com01Def.Com01Err.Ok
                     If iRecCnt = 0 Then
                         PO_ErrMsg = "更新データがありませんでした。" & vbCrLf & _
                                     "(生産データヘッダ　データNo[" & PI_HdStruct.DATA_NO & "])"
@@ -288,7 +288,7 @@ Exit_Update_D61_PRD_HD:
             Sql = Sql & " DATA_NO = " & PI_DataNo & " AND "
             Sql = Sql & " KAISYA_CD = '" & Replace(PI_KaisyaCd, "'", "''") & "' "
             Select Case m_Com01.RunSql(Sql, RecCnt)
-                Case Com01Def.Com01Err.Sucsess
+                Case Com01Def.Com01Err.Ok
                     'OK
                 Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf & _

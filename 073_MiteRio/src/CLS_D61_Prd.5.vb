@@ -171,7 +171,7 @@ Partial Public Class CLS_D61_Prd
             objErr = m_Com01.RunSql(stbSQL.ToString)
 
             Select Case objErr
-                Case Com01Def.Com01Err.Normal
+                Case Com01Def.Com01Err.Ok
                 ' The message gives DataNo and MEI_SEQ so the user can find the line that
                 ' collided.
                 Case Com01Def.Com01Err.PrKeyErr
@@ -298,7 +298,7 @@ Partial Public Class CLS_D61_Prd
             ' There is no separate duplicate-key case here. Any result other than Normal or
             ' LockErr goes to the general failure message.
             Select Case objErr
-                Case Com01Def.Com01Err.Normal
+                Case Com01Def.Com01Err.Ok
                 Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbNewLine & _
                                 "(生産データボディ　データNo[" & CStr(PI_DataNo) & "]　明細SEQ[" & CStr(PI_BdStruct.MEI_SEQ) & "])"
@@ -371,7 +371,7 @@ Partial Public Class CLS_D61_Prd
             objErr = m_Com01.RunSql(stbSQL)
 
             Select Case objErr
-                Case Com01Def.Com01Err.Normal
+                Case Com01Def.Com01Err.Ok
                 Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。"
                     ' When every line of the DataNo was targeted, the message shows 全て in place of

@@ -260,7 +260,7 @@ Partial Public Class CLS_M52_Hin
                 '関数内でトランザクション開始
 
                 succRet = m_Com01.BeginTrans()
-                If succRet <> Com01Err.Succ Then
+                If succRet <> Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
@@ -308,7 +308,7 @@ Partial Public Class CLS_M52_Hin
                 PO_ErrMsg &= "(倉庫商品マスタ" & ChrW(12288) & "倉庫コード[" & PI_UpdStruct.SOUKO_CD & "]、商品コード[" & PI_UpdStruct.HIN_CD & "]、寸法１[" & PI_UpdStruct.SUNPOU_1 & "]、寸法２[" & PI_UpdStruct.SUNPOU_2 & "]、寸法３[" & PI_UpdStruct.SUNPOU_3 & "]、長さ[" & PI_UpdStruct.SUNPOU_4 & "])"
                 FncUpdateSoukoHin = gCom01_LOCK
                 GoTo ErrExit2
-            ElseIf succRet <> Com01Err.Succ Then
+            ElseIf succRet <> Com01Err.Ok Then
                 '更新エラー
                 PO_ErrMsg = "得意先事業所別残高マスタの更新に失敗しました。"
                 PO_ErrMsg &= "(倉庫商品マスタ" & ChrW(12288) & "倉庫コード[" & PI_UpdStruct.SOUKO_CD & "]、商品コード[" & PI_UpdStruct.HIN_CD & "]、寸法１[" & PI_UpdStruct.SUNPOU_1 & "]、寸法２[" & PI_UpdStruct.SUNPOU_2 & "]、寸法３[" & PI_UpdStruct.SUNPOU_3 & "]、長さ[" & PI_UpdStruct.SUNPOU_4 & "])"
@@ -507,7 +507,7 @@ EndExit:
                 '呼び出し元からトランザクション未開始でコミットをするように指示があった場合
                 '関数内でトランザクション開始
                 succRet = m_Com01.BeginTrans()
-                If succRet <> Com01Err.Succ Then
+                If succRet <> Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
@@ -571,7 +571,7 @@ EndExit:
                 PO_ErrMsg &= "(倉庫商品マスタ" & ChrW(12288) & "倉庫コード[" & PI_AddStruct.SOUKO_CD & "]、商品コード[" & PI_AddStruct.HIN_CD & "]、寸法１[" & PI_AddStruct.SUNPOU_1 & "]、寸法２[" & PI_AddStruct.SUNPOU_2 & "]、寸法３[" & PI_AddStruct.SUNPOU_3 & "]、長さ[" & PI_AddStruct.SUNPOU_4 & "])"
                 FncInsertSoukoHin = gCom01_LOCK
                 GoTo ErrExit2
-            ElseIf succRet <> Com01Err.Succ Then
+            ElseIf succRet <> Com01Err.Ok Then
                 PO_ErrMsg = "商品マスタの追加に失敗しました。"
                 PO_ErrMsg &= "(倉庫商品マスタ" & ChrW(12288) & "倉庫コード[" & PI_AddStruct.SOUKO_CD & "]、商品コード[" & PI_AddStruct.HIN_CD & "]、寸法１[" & PI_AddStruct.SUNPOU_1 & "]、寸法２[" & PI_AddStruct.SUNPOU_2 & "]、寸法３[" & PI_AddStruct.SUNPOU_3 & "]、長さ[" & PI_AddStruct.SUNPOU_4 & "])"
                 GoTo ErrExit2

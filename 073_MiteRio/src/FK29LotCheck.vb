@@ -335,7 +335,7 @@ Friend Module FK29LotCheck
             cErr = gcnnMain.ExecuteAdapter(sSQL.ToString, dsTmp, "")
 
             ' SQLエラー発生
-            If cErr <> Com01Def.Com01Err.Suc Then
+            If cErr <> Com01Def.Com01Err.Ok Then
                 ' On an Inv result the function returns 15 with PO_ErrMsg left empty. Any
                 ' other failure keeps -255 and sets the message.
                 If cErr = Com01Def.Com01Err.Inv Then

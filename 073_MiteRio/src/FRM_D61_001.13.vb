@@ -196,7 +196,7 @@ Partial Public Class FRM_D61_001
             '----------------------------------------------------------------------------------------
             'エラー判定
             '----------------------------------------------------------------------------------------
-            If wErr <> Com01Def.Com01Err.Non Then
+            If wErr <> Com01Def.Com01Err.Ok Then
                 ' Results: 15 for Inv with an empty message, -255 with a message for any other
                 ' error, and 0 when the query runs. A query that finds no row also returns 0.
                 If wErr = Com01Def.Com01Err.Inv Then

@@ -192,7 +192,7 @@ Partial Public Class FRM_D61_001
             laovResults = New DataSet
             udtERR = gcnnMain.ExecuteAdapter(icnuSQLCmd.ToString, laovResults, "")
 
-            If udtERR <> Com01Def.Com01Err.Nml Then
+            If udtERR <> Com01Def.Com01Err.Ok Then
                 ' An Inv result is reported as 15 with no message. Every other non-normal result
                 ' returns -255 with the read-failure message.
                 If udtERR = Com01Def.Com01Err.Inv Then

@@ -175,7 +175,7 @@ Partial Public Class FRM_D61_001
             If ComErr = Com01Def.Com01Err.Inv Then
                 Ret = 15
                 Exit Try
-            ElseIf ComErr <> Com01Def.Com01Err.Suc Then
+            ElseIf ComErr <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "倉庫商品累計の読み込みに失敗しました。"
                 Exit Try
             End If
@@ -355,7 +355,7 @@ Partial Public Class FRM_D61_001
             If ComErr = Com01Def.Com01Err.Inv Then
                 Ret = 15
                 Exit Try
-            ElseIf ComErr <> Com01Def.Com01Err.Suc Then
+            ElseIf ComErr <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "受注データボディの読み込みに失敗しました。"
                 Exit Try
             End If

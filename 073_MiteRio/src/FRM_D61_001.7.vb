@@ -184,7 +184,7 @@ Partial Public Class FRM_D61_001
             stcErr = gcnnMain.ExecuteAdapter(strSQL, ds, "")
 
             '0レコードの場合は、初期表示
-            If stcErr <> Com01Def.Com01Err.Suc Then
+            If stcErr <> Com01Def.Com01Err.Ok Then
                 ' Inv from the adapter is taken as no matching rows, so the screen keeps its
                 ' defaults and the call still succeeds. Any other failure returns -255 with a
                 ' message. Exit Try still runs the Finally block.

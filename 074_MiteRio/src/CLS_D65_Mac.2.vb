@@ -230,8 +230,8 @@ Partial Public Class CLS_D65_Mac
             .GOTANTOU = CType(PI_dr.Item("GOTANTOU"), String).Trim                 ' (D67)御担当係
             ' CType to an enum does not check that the number is a defined member, so an unknown
             ' flag value passes through unchanged.
-            .KAKOU_FL = CType(PI_dr.Item("KAKOU_FL"), Definitions.genmMacFl)       ' (D67)加工フラグ
-            .ZAI_SYU_FL = CType(PI_dr.Item("ZAI_SYU_FL"), Definitions.genmZaiSyuFl) ' (D67)材種フラグ
+            .KAKOU_FL = CType(PI_dr.Item("KAKOU_FL"), FKDef.genmMacFl)       ' (D67)加工フラグ
+            .ZAI_SYU_FL = CType(PI_dr.Item("ZAI_SYU_FL"), FKDef.genmZaiSyuFl) ' (D67)材種フラグ
             .KAKOUSYU_CD = CType(PI_dr.Item("KAKOUSYU_CD"), String).Trim           ' (D67)加工種類
             .TAN_CD = CType(PI_dr.Item("TAN_CD"), String).Trim                     ' (D67)担当者CD
             .BUKA_CD = CType(PI_dr.Item("BUKA_CD"), String).Trim                   ' (D67)部課CD
@@ -352,20 +352,20 @@ Partial Public Class CLS_D65_Mac
             .DENKU_RM = CType(PI_dr.Item("DENKU_RM"), String).Trim               ' (M57)伝区略名
 
             .Hin_JIGYOU_CD = CType(PI_dr.Item("Hin_JIGYOU_CD"), String).Trim      ' (M02)品_事業所ＣＤ
-            .Hin_JUR_HSU_FL = CType(PI_dr.Item("Hin_JUR_HSU_FL"), Definitions.genmJurHsuFl)          ' (M02)品_重量端数フラグ
-            .Hin_LOT_FL = CType(PI_dr.Item("Hin_LOT_FL"), Definitions.genmLotFl)                      ' (M02)品_ロットフラグ
+            .Hin_JUR_HSU_FL = CType(PI_dr.Item("Hin_JUR_HSU_FL"), FKDef.genmJurHsuFl)          ' (M02)品_重量端数フラグ
+            .Hin_LOT_FL = CType(PI_dr.Item("Hin_LOT_FL"), FKDef.genmLotFl)                      ' (M02)品_ロットフラグ
             .Hin_SUR_HGEN_TNK_NUKI = PI_dr.Item("Hin_SUR_HGEN_TNK_NUKI")        ' (M02)品_数量_変更前原単価抜き
             .Hin_JUR_HGEN_TNK_NUKI = PI_dr.Item("Hin_JUR_HGEN_TNK_NUKI")        ' (M02)品_重量_変更前原単価抜き
             .Hin_SUR_ZAI_TNK = PI_dr.Item("Hin_SUR_ZAI_TNK")                    ' (M02)品_数量_材料単価
             .Hin_JUR_ZAI_TNK = PI_dr.Item("Hin_JUR_ZAI_TNK")                    ' (M02)品_重量_材料単価
-            .Hin_ZAIKO_YOUHI = CType(PI_dr.Item("Hin_ZAIKO_YOUHI"), Definitions.StockNeedFlag)       ' (M02)品_在庫要否
-            .Hin_GENKA_HOU = CType(PI_dr.Item("Hin_GENKA_HOU"), Definitions.genmGenkaHou)            ' (M02)品_原価方法
-            .Hin_SUR_KANRI_KBN = CType(PI_dr.Item("Hin_SUR_KANRI_KBN"), Definitions.genmSurKanriKbn) ' (M02)品_数量管理区分
-            .Hin_KNG_HSU_FL = CType(PI_dr.Item("Hin_KNG_HSU_FL"), Definitions.genmKngHsuFl)          ' (M02)品_金額端数フラグ
+            .Hin_ZAIKO_YOUHI = CType(PI_dr.Item("Hin_ZAIKO_YOUHI"), FKDef.StockNeedFlag)       ' (M02)品_在庫要否
+            .Hin_GENKA_HOU = CType(PI_dr.Item("Hin_GENKA_HOU"), FKDef.genmGenkaHou)            ' (M02)品_原価方法
+            .Hin_SUR_KANRI_KBN = CType(PI_dr.Item("Hin_SUR_KANRI_KBN"), FKDef.genmSurKanriKbn) ' (M02)品_数量管理区分
+            .Hin_KNG_HSU_FL = CType(PI_dr.Item("Hin_KNG_HSU_FL"), FKDef.genmKngHsuFl)          ' (M02)品_金額端数フラグ
 
             .Kou_HIJYU = PI_dr.Item("Kou_HIJYU")                  ' (M09)工程比重
             .Hyo_METUKE = PI_dr.Item("Hyo_METUKE")                ' (M34)評価_目付
-            .Kei_JUR_KEI_FL = CType(PI_dr.Item("Kei_JUR_KEI_FL"), Definitions.genmJurKeiFl)          ' (M34)計_重量計算フラグ
+            .Kei_JUR_KEI_FL = CType(PI_dr.Item("Kei_JUR_KEI_FL"), FKDef.genmJurKeiFl)          ' (M34)計_重量計算フラグ
 
             '---※1行分取得済---
 

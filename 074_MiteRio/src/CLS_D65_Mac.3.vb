@@ -204,18 +204,18 @@ Partial Public Class CLS_D65_Mac
             '-------------------------------------------------------
             '01.入力チェック
             '-------------------------------------------------------
-            If Trim(GlobalSettings.gunyINP_MIN_YMD) <> "" Then
+            If Trim(FK01.gunyINP_MIN_YMD) <> "" Then
                 ' Dates are compared as strings, which matches date order only when both are
                 ' fixed-width digit strings in the same format. Both bounds are inclusive, and a
                 ' blank bound is not checked.
-                If GlobalSettings.gunyINP_MIN_YMD > PI_HdStruct.DEN_YMD Then
-                    PO_ErrMsg = "伝票日付には、入力可能年月日自(" & DateFormatter.ToYMDFormat(GlobalSettings.gunyINP_MIN_YMD, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD) & ")以降の日付のみ指定可能です。"
+                If FK01.gunyINP_MIN_YMD > PI_HdStruct.DEN_YMD Then
+                    PO_ErrMsg = "伝票日付には、入力可能年月日自(" & Com06.ToYMDFormat(FK01.gunyINP_MIN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")以降の日付のみ指定可能です。"
                     Exit Try
                 End If
             End If
-            If Trim(GlobalSettings.gunyINP_MAX_YMD) <> "" Then
-                If PI_HdStruct.DEN_YMD > GlobalSettings.gunyINP_MAX_YMD Then
-                    PO_ErrMsg = "伝票日付には、入力可能年月日至(" & DateFormatter.ToYMDFormat(GlobalSettings.gunyINP_MAX_YMD, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD) & ")以下の日付のみ指定可能です。"
+            If Trim(FK01.gunyINP_MAX_YMD) <> "" Then
+                If PI_HdStruct.DEN_YMD > FK01.gunyINP_MAX_YMD Then
+                    PO_ErrMsg = "伝票日付には、入力可能年月日至(" & Com06.ToYMDFormat(FK01.gunyINP_MAX_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")以下の日付のみ指定可能です。"
                     Exit Try
                 End If
             End If
@@ -235,7 +235,7 @@ Partial Public Class CLS_D65_Mac
             '-------------------------------------------------------
             '採番
             '-------------------------------------------------------
-            If GlobalSettings.FK01_GetSaiban(True, "K", PI_HdStruct.DEN_YMD, SaiStruct.SAIBANHOU,
+            If FK01.FK01_GetSaiban(True, "K", PI_HdStruct.DEN_YMD, SaiStruct.SAIBANHOU,
                                    SaiStruct.DATA_NO, SaiStruct.DEN_NO, PO_ErrMsg,
                                    SaiStruct.MIN_NO, SaiStruct.MAX_NO) <> 0 Then
                 Exit Try
@@ -245,7 +245,7 @@ Partial Public Class CLS_D65_Mac
             ' unless numbering is manual.
             PI_HdStruct.DATA_NO = SaiStruct.DATA_NO
             '採番方法が「手入力」＝入力された伝票Noを使用する。それ以外は採番されたものを使用
-            If SaiStruct.SAIBANHOU <> Definitions.genmSaibanHou.Nyuryoku Then
+            If SaiStruct.SAIBANHOU <> FKDef.genmSaibanHou.Nyuryoku Then
                 PI_HdStruct.DEN_NO = SaiStruct.DEN_NO
             End If
 
@@ -282,13 +282,13 @@ Partial Public Class CLS_D65_Mac
                 BdData = PI_HdStruct.DetailLines(i)
                 Select Case BdData.KousinSiji
                     Case EditAction.Add
-                        If BdData.Hin_LOT_FL = Definitions.genmLotFl.LOT Then
+                        If BdData.Hin_LOT_FL = FKDef.genmLotFl.LOT Then
                             ' A lot renban is allocated only for lot-managed lines that arrive
                             ' with LOT_RENBAN 0. A nonzero renban is kept as given, even with a
                             ' blank LOT_NO. A LOT_NO already filled in is kept even when a new
                             ' renban is allocated.
                             If BdData.LOT_RENBAN = 0 Then
-                                If GlobalSettings.FK01_GetSaiban_Oya(True, "B", Nothing, BdData.LOT_RENBAN, PO_ErrMsg, 0, 0) <> 0 Then
+                                If FK01.FK01_GetSaiban_Oya(True, "B", Nothing, BdData.LOT_RENBAN, PO_ErrMsg, 0, 0) <> 0 Then
                                     Exit Try
                                 End If
                                 If Trim(BdData.LOT_NO) = "" Then
@@ -315,7 +315,7 @@ Partial Public Class CLS_D65_Mac
 
             ' Stock and lot tables are written only for Jisseki slips. These calls get only keys,
             ' not line data, so they run after all lines are stored.
-            If PI_HdStruct.KAKOU_FL = Definitions.genmMacFl.Jisseki Then
+            If PI_HdStruct.KAKOU_FL = FKDef.genmMacFl.Jisseki Then
 
                 '31.倉庫別在庫テーブルのインサート
                 If Insert_R31_SOUKO_HIN_ZAI(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, PI_HdStruct.DEN_YMD, _
@@ -338,17 +338,17 @@ Partial Public Class CLS_D65_Mac
 
             ' History rows are written after the data they copy, each tagged with the Insert log
             ' kind.
-            If GlobalSettings.gunyRIREKI_KBN = Definitions.genmRirekiKbn.Yes Then
+            If FK01.gunyRIREKI_KBN = FKDef.genmRirekiKbn.Yes Then
                 If Insert_DR65_KAKOU_HD_LOG(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, _
-                                         Definitions.genmLogKbn.Insert, PI_MntYmd, PO_ErrMsg) <> 0 Then
+                                         FKDef.genmLogKbn.Insert, PI_MntYmd, PO_ErrMsg) <> 0 Then
                     Exit Try
                 End If
                 If Insert_DR66_KAKOU_ZI_LOG_LOG_All(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, _
-                                                Definitions.genmLogKbn.Insert, PI_MntYmd, PO_ErrMsg) <> 0 Then
+                                                FKDef.genmLogKbn.Insert, PI_MntYmd, PO_ErrMsg) <> 0 Then
                     Exit Try
                 End If
                 If Insert_DR67_KAKOU_BD_LOG_All(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, _
-                                                Definitions.genmLogKbn.Insert, PI_MntYmd, PO_ErrMsg) <> 0 Then
+                                                FKDef.genmLogKbn.Insert, PI_MntYmd, PO_ErrMsg) <> 0 Then
                     Exit Try
                 End If
             End If
@@ -423,15 +423,15 @@ Partial Public Class CLS_D65_Mac
             '-------------------------------------------------------
             '01.入力チェック
             '-------------------------------------------------------
-            If Trim(GlobalSettings.gunyINP_MIN_YMD) <> "" Then
-                If GlobalSettings.gunyINP_MIN_YMD > PI_HdStruct.DEN_YMD Then
-                    PO_ErrMsg = "伝票日付には、入力可能年月日自(" & DateFormatter.ToYMDFormat(GlobalSettings.gunyINP_MIN_YMD, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD) & ")以降の日付のみ指定可能です。"
+            If Trim(FK01.gunyINP_MIN_YMD) <> "" Then
+                If FK01.gunyINP_MIN_YMD > PI_HdStruct.DEN_YMD Then
+                    PO_ErrMsg = "伝票日付には、入力可能年月日自(" & Com06.ToYMDFormat(FK01.gunyINP_MIN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")以降の日付のみ指定可能です。"
                     Exit Try
                 End If
             End If
-            If Trim(GlobalSettings.gunyINP_MAX_YMD) <> "" Then
-                If PI_HdStruct.DEN_YMD > GlobalSettings.gunyINP_MAX_YMD Then
-                    PO_ErrMsg = "伝票日付には、入力可能年月日至(" & DateFormatter.ToYMDFormat(GlobalSettings.gunyINP_MAX_YMD, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD) & ")以下の日付のみ指定可能です。"
+            If Trim(FK01.gunyINP_MAX_YMD) <> "" Then
+                If PI_HdStruct.DEN_YMD > FK01.gunyINP_MAX_YMD Then
+                    PO_ErrMsg = "伝票日付には、入力可能年月日至(" & Com06.ToYMDFormat(FK01.gunyINP_MAX_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")以下の日付のみ指定可能です。"
                     Exit Try
                 End If
             End If
@@ -526,9 +526,9 @@ Partial Public Class CLS_D65_Mac
                 BdData = PI_HdStruct.DetailLines(i)
                 Select Case BdData.KousinSiji
                     Case EditAction.Add
-                        If BdData.Hin_LOT_FL = Definitions.genmLotFl.LOT Then
+                        If BdData.Hin_LOT_FL = FKDef.genmLotFl.LOT Then
                             If BdData.LOT_RENBAN = 0 Then
-                                RtnCd = GlobalSettings.FK01_GetSaiban_Oya(True, "B", Nothing, BdData.LOT_RENBAN, PO_ErrMsg, 0, 0)
+                                RtnCd = FK01.FK01_GetSaiban_Oya(True, "B", Nothing, BdData.LOT_RENBAN, PO_ErrMsg, 0, 0)
                                 If RtnCd <> 0 Then
                                     Exit Try  'エラー
                                 End If
@@ -546,9 +546,9 @@ Partial Public Class CLS_D65_Mac
                     Case EditAction.Update2
                         ' Update2 lines get the same lot allocation as Add lines when their renban
                         ' is still 0.
-                        If BdData.Hin_LOT_FL = Definitions.genmLotFl.LOT Then
+                        If BdData.Hin_LOT_FL = FKDef.genmLotFl.LOT Then
                             If BdData.LOT_RENBAN = 0 Then
-                                RtnCd = GlobalSettings.FK01_GetSaiban_Oya(True, "B", Nothing, BdData.LOT_RENBAN, PO_ErrMsg, 0, 0)
+                                RtnCd = FK01.FK01_GetSaiban_Oya(True, "B", Nothing, BdData.LOT_RENBAN, PO_ErrMsg, 0, 0)
                                 If RtnCd <> 0 Then
                                     Exit Try  'エラー
                                 End If
@@ -574,7 +574,7 @@ Partial Public Class CLS_D65_Mac
                 End Select
             Next
 
-            If PI_HdStruct.KAKOU_FL = Definitions.genmMacFl.Jisseki Then
+            If PI_HdStruct.KAKOU_FL = FKDef.genmMacFl.Jisseki Then
 
                 '31.倉庫別在庫テーブルのインサート
                 RtnCd = Insert_R31_SOUKO_HIN_ZAI(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, PI_HdStruct.DEN_YMD, _
@@ -600,19 +600,19 @@ Partial Public Class CLS_D65_Mac
             ' Lets a caller suppress history even when history is enabled globally. It defaults to
             ' True, and WriteFromList does not pass it.
             If PI_RirekiKousinFl = True Then
-                If GlobalSettings.gunyRIREKI_KBN = Definitions.genmRirekiKbn.Yes Then
+                If FK01.gunyRIREKI_KBN = FKDef.genmRirekiKbn.Yes Then
                     RtnCd = Insert_DR65_KAKOU_HD_LOG(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, _
-                                             Definitions.genmLogKbn.Update, PI_MntYmd, PO_ErrMsg)
+                                             FKDef.genmLogKbn.Update, PI_MntYmd, PO_ErrMsg)
                     If RtnCd <> 0 Then
                         Exit Try  'エラー
                     End If
                     RtnCd = Insert_DR67_KAKOU_BD_LOG_All(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, _
-                                                         Definitions.genmLogKbn.Update, PI_MntYmd, PO_ErrMsg)
+                                                         FKDef.genmLogKbn.Update, PI_MntYmd, PO_ErrMsg)
                     If RtnCd <> 0 Then
                         Exit Try  'エラー
                     End If
                     RtnCd = Insert_DR66_KAKOU_ZI_LOG_LOG_All(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, _
-                                                             Definitions.genmLogKbn.Update, PI_MntYmd, PO_ErrMsg)
+                                                             FKDef.genmLogKbn.Update, PI_MntYmd, PO_ErrMsg)
                     If RtnCd <> 0 Then
                         Exit Try  'エラー
                     End If

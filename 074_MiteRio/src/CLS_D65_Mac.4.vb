@@ -32,14 +32,14 @@ Partial Public Class CLS_D65_Mac
             ' transaction, so a rejected date begins nothing.
             If Trim(gunyINP_MIN_YMD) <> "" Then
                 If gunyINP_MIN_YMD > PI_HdStruct.DEN_YMD Then
-                    PO_ErrMsg = "伝票日付には、入力可能年月日自(" & DateFormatter.ToYMDFormat(gunyINP_MIN_YMD, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD) & ")以降の日付のみ指定可能です。"
+                    PO_ErrMsg = "伝票日付には、入力可能年月日自(" & Com06.ToYMDFormat(gunyINP_MIN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")以降の日付のみ指定可能です。"
                     Exit Try
                 End If
             End If
 
             If Trim(gunyINP_MAX_YMD) <> "" Then
                 If PI_HdStruct.DEN_YMD > gunyINP_MAX_YMD Then
-                    PO_ErrMsg = "伝票日付には、入力可能年月日至(" & DateFormatter.ToYMDFormat(gunyINP_MAX_YMD, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD) & ")以下の日付のみ指定可能です。"
+                    PO_ErrMsg = "伝票日付には、入力可能年月日至(" & Com06.ToYMDFormat(gunyINP_MAX_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")以下の日付のみ指定可能です。"
                     Exit Try
                 End If
             End If
@@ -225,7 +225,7 @@ Partial Public Class CLS_D65_Mac
                                       Optional ByVal PI_OldCnter As Integer = -1) As Integer
 
         Dim r As Integer = -255
-        Dim comret As CommonDefinitions.Com01Err
+        Dim comret As Com01Def.Com01Err
         Dim SQLStr As New StringBuilder
         Dim SQLds As DataSet = Nothing
 
@@ -251,7 +251,7 @@ Partial Public Class CLS_D65_Mac
 
             Select Case comret
 
-                Case CommonDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
 
                     ' A counter of -1 means no counter check, only the lock. CNTER starts at 0 on
                     ' insert and Update_D65_KAKOU_HD adds 1 on every update. So a counter read as
@@ -274,7 +274,7 @@ Partial Public Class CLS_D65_Mac
 
                     r = 0
 
-                Case CommonDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
 
                     ' Inv is treated as the row no longer existing.
                     r = -150
@@ -288,7 +288,7 @@ Partial Public Class CLS_D65_Mac
 
                 ' Left at -255, like the Case Else below, so callers cannot tell a lock wait from
                 ' other failures by the result alone.
-                Case CommonDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
 
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため更新できません。" & vbCrLf & _
                                 "(加工データヘッダ　" & _
@@ -339,7 +339,7 @@ Partial Public Class CLS_D65_Mac
                                         ByVal PI_MntYmd As String, _
                                         ByRef PO_ErrMsg As String) As Integer
         Dim r As Integer = -255
-        Dim comret As CommonDefinitions.Com01Err
+        Dim comret As Com01Def.Com01Err
         Dim SQLStr As New StringBuilder
 
         Try
@@ -464,7 +464,7 @@ Partial Public Class CLS_D65_Mac
             Select Case comret
 
                 ' A row with the same company code and data number already exists; r stays -255.
-                Case CommonDefinitions.Com01Err.PrKeyErr
+                Case Com01Def.Com01Err.PrKeyErr
 
                     PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつ" & _
                                 "データが登録されたため登録できませんでした。" & vbCrLf & _
@@ -472,7 +472,7 @@ Partial Public Class CLS_D65_Mac
                                 "データNo[" & PI_HdStruct.DATA_NO & "]" & ")"
                     Exit Try
 
-                Case CommonDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
 
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、" & _
                                 "追加処理ができませんでした。" & vbCrLf & _
@@ -480,7 +480,7 @@ Partial Public Class CLS_D65_Mac
                                 "データNo[" & PI_HdStruct.DATA_NO & "]" & ")"
                     Exit Try
 
-                Case CommonDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     'Nothing
 
                 Case Else
@@ -521,7 +521,7 @@ Partial Public Class CLS_D65_Mac
                                         ByVal PI_MntYmd As String, _
                                         ByRef PO_ErrMsg As String) As Integer
         Dim r As Integer = -255
-        Dim comret As CommonDefinitions.Com01Err
+        Dim comret As Com01Def.Com01Err
         Dim SQLStr As New StringBuilder
         Dim affected As Integer
 
@@ -593,8 +593,8 @@ Partial Public Class CLS_D65_Mac
             Select Case comret
 
                 ' Ok falls through to the affected-row check below.
-                Case CommonDefinitions.Com01Err.Ok
-                Case CommonDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.Ok
+                Case Com01Def.Com01Err.LockErr
 
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、" & _
                                 "更新処理ができませんでした。" & vbCrLf & _
@@ -648,7 +648,7 @@ Partial Public Class CLS_D65_Mac
                                         ByVal PI_DataNo As Integer, _
                                         ByRef PO_ErrMsg As String) As Integer
         Dim r As Integer = -255
-        Dim comret As CommonDefinitions.Com01Err
+        Dim comret As Com01Def.Com01Err
         Dim SQLStr As New StringBuilder
 
         Try
@@ -667,8 +667,8 @@ Partial Public Class CLS_D65_Mac
 
             Select Case comret
 
-                Case CommonDefinitions.Com01Err.Ok
-                Case CommonDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.Ok
+                Case Com01Def.Com01Err.LockErr
 
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、" & _
                                 "更新処理ができませんでした。" & vbCrLf & _

@@ -26,7 +26,7 @@ Partial Public Class CLS_D65_Mac
         Insert_D66_KAKOU_ZI = -255
 
         Dim WW_sql As New StringBuilder
-        Dim ret As CommonDefinitions.Com01Err
+        Dim ret As Com01Def.Com01Err
         Dim count As Integer
 
         Try
@@ -117,15 +117,15 @@ Partial Public Class CLS_D65_Mac
             ' the generic text. Each message carries the DATA_NO and the MEI_SEQ so the user can
             ' tell which line failed.
             Select Case ret
-                Case CommonDefinitions.Com01Err.PrKeyErr
+                Case Com01Def.Com01Err.PrKeyErr
                     PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbCrLf & _
                                 "(加工データ材料　データNo[" & PI_DataNo & "]　材料明細SEQ[" & PI_ZaiStruct.MEI_SEQ & "])"
                     Exit Function
-                Case CommonDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbCrLf & _
                                 "(加工データ材料　データNo[" & PI_DataNo & "]　材料明細SEQ[" & PI_ZaiStruct.MEI_SEQ & "])"
                     Exit Function
-                Case CommonDefinitions.Com01Err.Normal
+                Case Com01Def.Com01Err.Ok
                 Case Else
                     PO_ErrMsg = "加工データボディの追加に失敗しました。" & vbCrLf & _
                                 "(加工データ材料　データNo[" & PI_DataNo & "]　材料明細SEQ[" & PI_ZaiStruct.MEI_SEQ & "])"
@@ -167,7 +167,7 @@ Partial Public Class CLS_D65_Mac
         Update_D66_KAKOU_ZAI = -255
 
         Dim WW_sql As New StringBuilder
-        Dim ret As CommonDefinitions.Com01Err
+        Dim ret As Com01Def.Com01Err
         Dim count As Integer
 
         Try
@@ -220,11 +220,11 @@ Partial Public Class CLS_D65_Mac
             ' A primary-key result has no case of its own here, so it falls to Case Else and gets
             ' the generic update-failure text.
             Select Case ret
-                Case CommonDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf & _
                                 "(加工データ材料　データNo[" & PI_DataNo & "]　明細SEQ[" & PI_ZaiStruct.MEI_SEQ & "])"
                     Exit Function
-                Case CommonDefinitions.Com01Err.Normal
+                Case Com01Def.Com01Err.Ok
                     ' A Normal result with zero rows means no line matched DATA_NO, MEI_SEQ and
                     ' KAISYA_CD. It is reported as an error and the call returns -255, not 0.
                     If count = 0 Then
@@ -269,7 +269,7 @@ Partial Public Class CLS_D65_Mac
         Delete_D66_KAKOU_ZI = -255
 
         Dim WW_sql As String
-        Dim ret As CommonDefinitions.Com01Err
+        Dim ret As Com01Def.Com01Err
         Dim count As Integer
 
         Try
@@ -291,7 +291,7 @@ Partial Public Class CLS_D65_Mac
 
             ret = _sqlExecutor.RunSql(WW_sql, count)
             Select Case ret
-                Case CommonDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。"
                     ' With the default of -1, the message shows 全て instead of a sequence number,
                     ' to match the wider delete.
@@ -303,7 +303,7 @@ Partial Public Class CLS_D65_Mac
                                     "(加工データ材料　データNo[" & PI_DataNo & "]　明細SEQ[全て])"
                     End If
                     Exit Function
-                Case CommonDefinitions.Com01Err.Normal
+                Case Com01Def.Com01Err.Ok
                 Case Else
                     PO_ErrMsg = "加工データ材料の更新に失敗しました。"
                     If PI_MeiSeq <> -1 Then
@@ -353,7 +353,7 @@ Partial Public Class CLS_D65_Mac
         ' early exit or exception.
         Insert_D67_KAKOU_BD = -255
         Dim WW_sql As New StringBuilder
-        Dim ret As CommonDefinitions.Com01Err
+        Dim ret As Com01Def.Com01Err
         Dim count As Integer
 
         Try
@@ -462,15 +462,15 @@ Partial Public Class CLS_D65_Mac
             ' PrKeyErr and LockErr get their own messages, and any other code except Normal falls
             ' to the generic text. Every message names the DATA_NO and the MEI_SEQ.
             Select Case ret
-                Case CommonDefinitions.Com01Err.PrKeyErr
+                Case Com01Def.Com01Err.PrKeyErr
                     PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbCrLf & _
                                 "(加工データボディ　データNo[" & PI_DataNo & "]　明細SEQ[" & PI_BdStruct.MEI_SEQ & "])"
                     Exit Function
-                Case CommonDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbCrLf & _
                                 "(加工データボディ　データNo[" & PI_DataNo & "]　明細SEQ[" & PI_BdStruct.MEI_SEQ & "])"
                     Exit Function
-                Case CommonDefinitions.Com01Err.Normal
+                Case Com01Def.Com01Err.Ok
                 Case Else
                     PO_ErrMsg = "加工データボディの追加に失敗しました。" & vbCrLf & _
                                 "(加工データボディ　データNo[" & PI_DataNo & "]　明細SEQ[" & PI_BdStruct.MEI_SEQ & "])"

@@ -32,7 +32,7 @@ Partial Public Class CLS_D65_Mac
         Dim SqlSb As System.Text.StringBuilder
         SqlSb = New System.Text.StringBuilder()
 
-        Dim cCom01Err As CommonDefinitions.Com01Err
+        Dim cCom01Err As Com01Def.Com01Err
 
         Try
 
@@ -100,7 +100,7 @@ Partial Public Class CLS_D65_Mac
             ' iGetCount receives the number of rows the update affected.
             cCom01Err = _sqlExecutor.RunSql(SqlSb.ToString, iGetCount)
 
-            If cCom01Err = CommonDefinitions.Com01Err.NoErr Then
+            If cCom01Err = Com01Def.Com01Err.Ok Then
 
                 ' No matching row is treated as an error, unlike the delete, and the method
                 ' returns -255.
@@ -110,7 +110,7 @@ Partial Public Class CLS_D65_Mac
                     Exit Try
                 End If
 
-            ElseIf cCom01Err = CommonDefinitions.Com01Err.LockErr Then
+            ElseIf cCom01Err = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf
                 PO_ErrMsg = PO_ErrMsg & "(加工データボディ　データNo[" & PI_DataNo & "]　明細SEQ[" & PI_BdStruct.MEI_SEQ & "])"
                 Exit Try
@@ -155,7 +155,7 @@ Partial Public Class CLS_D65_Mac
         Dim iRtn As Integer = -255
         Dim SqlStr As String
 
-        Dim cCom01Err As CommonDefinitions.Com01Err
+        Dim cCom01Err As Com01Def.Com01Err
 
         Try
 
@@ -179,11 +179,11 @@ Partial Public Class CLS_D65_Mac
             ' here.
             cCom01Err = _sqlExecutor.RunSql(SqlStr, 0)
 
-            If cCom01Err = CommonDefinitions.Com01Err.NoErr Then
+            If cCom01Err = Com01Def.Com01Err.Ok Then
 
                 '削除データ無しは正常コード
 
-            ElseIf cCom01Err = CommonDefinitions.Com01Err.LockErr Then
+            ElseIf cCom01Err = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。"
 
                 ' The message names the single line, or 全て when every line of the data number was
@@ -238,7 +238,7 @@ Partial Public Class CLS_D65_Mac
     ''' <remarks></remarks>
     Public Function Insert_DR65_KAKOU_HD_LOG(ByVal PI_KaisyaCd As String,
                                            ByVal PI_DataNo As Integer,
-                                           ByVal PI_LogKbn As CostDefinitions.genmLogKbn,
+                                           ByVal PI_LogKbn As FKDef.genmLogKbn,
                                            ByVal PI_MntYmd As String,
                                            ByRef PO_ErrMsg As String) As Integer
 
@@ -246,7 +246,7 @@ Partial Public Class CLS_D65_Mac
         Dim SqlSb As System.Text.StringBuilder
         SqlSb = New System.Text.StringBuilder()
 
-        Dim cCom01Err As CommonDefinitions.Com01Err
+        Dim cCom01Err As Com01Def.Com01Err
 
         Try
 
@@ -351,7 +351,7 @@ Partial Public Class CLS_D65_Mac
             ' MNT_PG_ID is fixed to 'D65' and MNT_PC_NM takes this terminal's name, not the values
             ' stored on the header.
             SqlSb.AppendLine(" 'D65', ")
-            SqlSb.AppendLine(" '" & Replace(GlobalSettings.gstrTanmatuName, "'", "''") & "', ")
+            SqlSb.AppendLine(" '" & Replace(FK01.gstrTanmatuName, "'", "''") & "', ")
             ' TRK_YMD keeps the header's original registration time, while MNT_YMD and CHG_YMD
             ' both take PI_MntYmd.
             SqlSb.AppendLine(" D65.TRK_YMD, ")
@@ -360,9 +360,9 @@ Partial Public Class CLS_D65_Mac
 
             ' This fills the INPMAN position, between CHG_YMD and CNTER. For a delete log the
             ' current operator is recorded. Otherwise the header's own INPMAN is copied.
-            If PI_LogKbn = CostDefinitions.genmLogKbn.Delete Then
+            If PI_LogKbn = FKDef.genmLogKbn.Delete Then
                 '業務履歴（削除）の場合のみ
-                SqlSb.AppendLine(" '" & Replace(GlobalSettings.gstrInpMan, "'", "''") & "', ")
+                SqlSb.AppendLine(" '" & Replace(FK01.gstrInpMan, "'", "''") & "', ")
             Else
                 '業務履歴（更新）の場合
                 SqlSb.AppendLine(" D65.INPMAN, ")
@@ -380,13 +380,13 @@ Partial Public Class CLS_D65_Mac
 
             cCom01Err = _sqlExecutor.RunSql(SqlSb.ToString, 0)
 
-            If cCom01Err = CommonDefinitions.Com01Err.NoErr Then
+            If cCom01Err = Com01Def.Com01Err.Ok Then
 
-            ElseIf cCom01Err = CommonDefinitions.Com01Err.PrKeyErr Then
+            ElseIf cCom01Err = Com01Def.Com01Err.PrKeyErr Then
                 PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbCrLf
                 PO_ErrMsg = PO_ErrMsg & "(加工履歴データヘッダ　データNo[" & PI_DataNo & "]　更新日時[" & PI_MntYmd & "])"
                 Exit Try
-            ElseIf cCom01Err = CommonDefinitions.Com01Err.LockErr Then
+            ElseIf cCom01Err = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbCrLf
                 PO_ErrMsg = PO_ErrMsg & "(加工履歴データヘッダ　データNo[" & PI_DataNo & "]　更新日時[" & PI_MntYmd & "])"
                 Exit Try
@@ -422,7 +422,7 @@ Partial Public Class CLS_D65_Mac
     ''' <remarks></remarks>
     Public Function Insert_DR66_KAKOU_ZI_LOG_LOG_All(ByVal PI_KaisyaCd As String,
                                                      ByVal PI_DataNo As Integer,
-                                                     ByVal PI_LogKbn As CostDefinitions.genmLogKbn,
+                                                     ByVal PI_LogKbn As FKDef.genmLogKbn,
                                                      ByVal PI_MntYmd As String,
                                                      ByRef PO_ErrMsg As String) As Integer
 
@@ -430,7 +430,7 @@ Partial Public Class CLS_D65_Mac
         Dim SqlSb As System.Text.StringBuilder
         SqlSb = New System.Text.StringBuilder()
 
-        Dim cCom01Err As CommonDefinitions.Com01Err
+        Dim cCom01Err As Com01Def.Com01Err
 
         Try
 
@@ -507,9 +507,9 @@ Partial Public Class CLS_D65_Mac
 
             ' This fills the INPMAN position. A delete log records the current operator, and any
             ' other log type keeps each line's own INPMAN.
-            If PI_LogKbn = CostDefinitions.genmLogKbn.Delete Then
+            If PI_LogKbn = FKDef.genmLogKbn.Delete Then
                 '業務履歴（削除）の場合のみ
-                SqlSb.AppendLine(" '" & Replace(GlobalSettings.gstrInpMan, "'", "''") & "', ")
+                SqlSb.AppendLine(" '" & Replace(FK01.gstrInpMan, "'", "''") & "', ")
             Else
                 '業務履歴（更新）の場合
                 SqlSb.AppendLine(" D66.INPMAN, ")
@@ -526,13 +526,13 @@ Partial Public Class CLS_D65_Mac
 
             ' Because lines are copied as a set, one duplicate key or lock makes the whole
             ' statement fail, and the message reports 全て instead of a single line.
-            If cCom01Err = CommonDefinitions.Com01Err.NoErr Then
+            If cCom01Err = Com01Def.Com01Err.Ok Then
 
-            ElseIf cCom01Err = CommonDefinitions.Com01Err.PrKeyErr Then
+            ElseIf cCom01Err = Com01Def.Com01Err.PrKeyErr Then
                 PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbCrLf
                 PO_ErrMsg = PO_ErrMsg & "(加工履歴データボディ　データNo[" & PI_DataNo & "]　明細SEQ[全て]　更新日時[" & PI_MntYmd & "])"
                 Exit Try
-            ElseIf cCom01Err = CommonDefinitions.Com01Err.LockErr Then
+            ElseIf cCom01Err = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbCrLf
                 PO_ErrMsg = PO_ErrMsg & "(加工履歴データボディ　データNo[" & PI_DataNo & "]　明細SEQ[全て]　更新日時[" & PI_MntYmd & "])"
                 Exit Try

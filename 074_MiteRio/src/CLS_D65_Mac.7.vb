@@ -10,10 +10,10 @@ Partial Public Class CLS_D65_Mac
     '       : ByVal PI_MntYmd メンテ年月日
     '   戻値: 0:正常 0以外：異常
     '******************************************************************************
-    Public Function Insert_DR67_KAKOU_BD_LOG_All(ByVal PI_KaisyaCd As String, ByVal PI_DataNo As Integer, ByVal PI_LogKbn As CostDefinitions.genmLogKbn, ByVal PI_MntYmd As String, ByRef PO_ErrMsg As String) As Integer
+    Public Function Insert_DR67_KAKOU_BD_LOG_All(ByVal PI_KaisyaCd As String, ByVal PI_DataNo As Integer, ByVal PI_LogKbn As FKDef.genmLogKbn, ByVal PI_MntYmd As String, ByRef PO_ErrMsg As String) As Integer
 
         Dim iRegCnt As Integer
-        Dim lErr As CommonDefinitions.Com01Err
+        Dim lErr As Com01Def.Com01Err
         Dim strSQL As StringBuilder = New StringBuilder
 
 
@@ -110,9 +110,9 @@ Partial Public Class CLS_D65_Mac
             strSQL.AppendLine(" '" & Replace(PI_MntYmd, "'", "''") & "', ")
             ' On a delete log, INPMAN records the current user. On other logs it keeps the body
             ' line's own INPMAN.
-            If PI_LogKbn = CostDefinitions.genmLogKbn.Delete Then
+            If PI_LogKbn = FKDef.genmLogKbn.Delete Then
                 '削除の場合
-                strSQL.AppendLine(" '" & Replace(GlobalSettings.gstrInpMan, "'", "''") & "', ")
+                strSQL.AppendLine(" '" & Replace(FK01.gstrInpMan, "'", "''") & "', ")
             Else
                 strSQL.AppendLine(" D67.INPMAN, ")
             End If
@@ -131,7 +131,7 @@ Partial Public Class CLS_D65_Mac
 
             Select Case lErr
 
-                Case Is = CommonDefinitions.Com01Err.PrKeyErr
+                Case Is = Com01Def.Com01Err.PrKeyErr
                     '主キー制約エラー
                     PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。"
                     ' The detail line names the job and the maintenance date, so the user can tell
@@ -139,13 +139,13 @@ Partial Public Class CLS_D65_Mac
                     PO_ErrMsg = PO_ErrMsg & vbCrLf & "(加工履歴データボディ　データNo[" & PI_DataNo & "]　明細SEQ[全て]　更新日時[" & PI_MntYmd & "])"
                     GoTo PROC_EXIT
 
-                Case Is = CommonDefinitions.Com01Err.LockErr
+                Case Is = Com01Def.Com01Err.LockErr
                     'ロックエラー
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。"
                     PO_ErrMsg = PO_ErrMsg & vbCrLf & "(加工履歴データボディ　データNo[" & PI_DataNo & "]　明細SEQ[全て]　更新日時[" & PI_MntYmd & "])"
                     GoTo PROC_EXIT
 
-                Case Is = CommonDefinitions.Com01Err.OK
+                Case Is = Com01Def.Com01Err.OK
                     '正常終了
 
                 Case Else
@@ -181,7 +181,7 @@ PROC_EXIT:
     Private Function Insert_R31_SOUKO_HIN_ZAI(ByVal PI_KaisyaCd As String, ByVal PI_DataNo As Integer, ByVal PI_InOutYmd As String, ByVal PI_MntYmd As String, ByRef PO_ErrMsg As String) As Integer
 
         Dim iRegCnt As Integer
-        Dim lErr As CommonDefinitions.Com01Err
+        Dim lErr As Com01Def.Com01Err
         Dim strSQL As StringBuilder = New StringBuilder
 
         '初期化
@@ -267,7 +267,7 @@ PROC_EXIT:
             ' TRK_YMD and MNT_YMD both take PI_MntYmd. INPMAN is the current user.
             strSQL.AppendLine(" '" & Replace(PI_MntYmd, "'", "''") & "' AS TRK_YMD, ")
             strSQL.AppendLine(" '" & Replace(PI_MntYmd, "'", "''") & "' AS MNT_YMD, ")
-            strSQL.AppendLine(" '" & Replace(GlobalSettings.gstrInpMan, "'", "''") & "' AS INPMAN ")
+            strSQL.AppendLine(" '" & Replace(FK01.gstrInpMan, "'", "''") & "' AS INPMAN ")
             '2018/11/22 CHG START
             strSQL.AppendLine(" FROM D65_KAKOU_HD AS H ")
             strSQL.AppendLine(" INNER JOIN D66_KAKOU_ZI AS Z ON ")
@@ -295,19 +295,19 @@ PROC_EXIT:
 
             Select Case lErr
 
-                Case Is = CommonDefinitions.Com01Err.PrKeyErr
+                Case Is = Com01Def.Com01Err.PrKeyErr
                     '主キー制約エラー
                     PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。"
                     PO_ErrMsg = PO_ErrMsg & vbCrLf & "(倉庫商品累計(通常商品分-材料項目)　加工データNo[" & PI_DataNo & "])"
                     GoTo PROC_EXIT
 
-                Case Is = CommonDefinitions.Com01Err.LockErr
+                Case Is = Com01Def.Com01Err.LockErr
                     'ロックエラー
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。"
                     PO_ErrMsg = PO_ErrMsg & vbCrLf & "(倉庫商品累計(通常商品分-材料項目)　加工データNo[" & PI_DataNo & "])"
                     GoTo PROC_EXIT
 
-                Case Is = CommonDefinitions.Com01Err.OK
+                Case Is = Com01Def.Com01Err.OK
                     '正常終了
 
                 Case Else
@@ -342,7 +342,7 @@ PROC_EXIT:
     Private Function Insert_R31_SOUKO_HIN(ByVal PI_KaisyaCd As String, ByVal PI_DataNo As Integer, ByVal PI_InOutYmd As String, ByVal PI_MntYmd As String, ByRef PO_ErrMsg As String) As Integer
 
         Dim iRegCnt As Integer
-        Dim lErr As CommonDefinitions.Com01Err
+        Dim lErr As Com01Def.Com01Err
         Dim strSQL As StringBuilder = New StringBuilder
 
         '初期化
@@ -425,7 +425,7 @@ PROC_EXIT:
             strSQL.AppendLine(" CASE C06.ZAIK_FUGO WHEN -1 THEN B.JUR_GENTANKA ELSE 0 END AS CALC_JUR_GENTANKA, ")
             strSQL.AppendLine(" '" & Replace(PI_MntYmd, "'", "''") & "' AS TRK_YMD, ")
             strSQL.AppendLine(" '" & Replace(PI_MntYmd, "'", "''") & "' AS MNT_YMD, ")
-            strSQL.AppendLine(" '" & Replace(GlobalSettings.gstrInpMan, "'", "''") & "' AS INPMAN ")
+            strSQL.AppendLine(" '" & Replace(FK01.gstrInpMan, "'", "''") & "' AS INPMAN ")
             '2018/11/22 CHG START
             strSQL.AppendLine(" FROM D65_KAKOU_HD AS H ")
             strSQL.AppendLine(" INNER JOIN D67_KAKOU_BD AS B ON ")
@@ -453,19 +453,19 @@ PROC_EXIT:
 
             Select Case lErr
 
-                Case Is = CommonDefinitions.Com01Err.PrKeyErr
+                Case Is = Com01Def.Com01Err.PrKeyErr
                     '主キー制約エラー
                     PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。"
                     PO_ErrMsg = PO_ErrMsg & vbCrLf & "(倉庫商品累計(通常商品分)　加工データNo[" & PI_DataNo & "])"
                     GoTo PROC_EXIT
 
-                Case Is = CommonDefinitions.Com01Err.LockErr
+                Case Is = Com01Def.Com01Err.LockErr
                     'ロックエラー
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。"
                     PO_ErrMsg = PO_ErrMsg & vbCrLf & "(倉庫商品累計(通常商品分)　加工データNo[" & PI_DataNo & "])"
                     GoTo PROC_EXIT
 
-                Case Is = CommonDefinitions.Com01Err.OK
+                Case Is = Com01Def.Com01Err.OK
                     '正常終了
 
                 Case Else
@@ -497,7 +497,7 @@ PROC_EXIT:
     '******************************************************************************
     Private Function Delete_R31_SOUKO_HIN(ByVal PI_KaisyaCd As String, ByVal PI_DataNo As Integer, ByRef PO_ErrMsg As String) As Integer
 
-        Dim lErr As CommonDefinitions.Com01Err
+        Dim lErr As Com01Def.Com01Err
         Dim iRegCnt As Integer
 
         '初期化
@@ -525,13 +525,13 @@ PROC_EXIT:
             ' general message.
             Select Case lErr
 
-                Case Is = CommonDefinitions.Com01Err.LockErr
+                Case Is = Com01Def.Com01Err.LockErr
                     'ロックエラー
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。"
                     PO_ErrMsg = PO_ErrMsg & vbCrLf & "(倉庫商品累計　加工データNo[" & PI_DataNo & "])"
                     GoTo PROC_EXIT
 
-                Case Is = CommonDefinitions.Com01Err.OK
+                Case Is = Com01Def.Com01Err.OK
                     '正常終了
 
                 Case Else

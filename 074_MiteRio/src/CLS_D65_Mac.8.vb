@@ -1,7 +1,7 @@
 Option Strict On
 
 Imports FarPoint.Win
-Imports Definitions
+Imports FKDef
 Imports System.Math
 Imports System.Text
 
@@ -18,7 +18,7 @@ Partial Public Class CLS_D65_Mac
         ' PO_ErrMsg carries the reason.
         Insert_R33_LOT = -255
 
-        Dim rtn As CommonDefinitions.Com01Err
+        Dim rtn As Com01Def.Com01Err
         Dim strSQL As New StringBuilder
         Dim ds As DataSet = Nothing
         Dim strOrgLotIrisuu As String
@@ -42,12 +42,12 @@ Partial Public Class CLS_D65_Mac
             strSQL.AppendLine("LEFT JOIN R33_LOT AS R33 ON ")
             strSQL.AppendLine("R33.LOT_RENBAN = D66.LOT_RENBAN AND ")
             ' Both the R33 join and the D66 filter use the global company code, not PI_KaisyaCd.
-            strSQL.AppendLine("R33.KAISYA_CD = '" & Replace(GlobalSettings.gstrKaiCd, "'", "''") & "' ")
+            strSQL.AppendLine("R33.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")
             strSQL.AppendLine("WHERE  ")
             ' Material lines with LOT_RENBAN 0 carry no lot and take no part in the source lookup.
             strSQL.AppendLine("D66.LOT_RENBAN <> 0 AND ")
             strSQL.AppendLine("D66.DATA_NO = " & PI_DataNo & " AND ")
-            strSQL.AppendLine("D66.KAISYA_CD = '" & Replace(GlobalSettings.gstrKaiCd, "'", "''") & "' ")
+            strSQL.AppendLine("D66.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")
             strSQL.AppendLine("ORDER BY  ")
             ' Only GROUP_NO is ordered, so the order of material lines inside one group is not
             ' fixed. That order decides both the concatenation of ORG_LOT_RENBAN and which in-date
@@ -60,7 +60,7 @@ Partial Public Class CLS_D65_Mac
             rtn = _sqlExecutor.ExecuteAdapter(strSQL.ToString, ds, "D66")
             Select Case rtn
                 ' Inv is accepted along with Ok, so the method goes on to read product lines.
-                Case CommonDefinitions.Com01Err.Ok, CommonDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv
 
                 Case Else
                     PO_ErrMsg = "データの読み込みに失敗しました(LOT管理テーブル更新用材料ﾃﾞｰﾀ)"
@@ -100,7 +100,7 @@ Partial Public Class CLS_D65_Mac
 
             strSQL.AppendLine("INNER JOIN D67_KAKOU_BD AS B ON ")
             strSQL.AppendLine("B.DATA_NO = H.DATA_NO AND  ")
-            strSQL.AppendLine("B.KAISYA_CD = '" & Replace(GlobalSettings.gstrKaiCd, "'", "''") & "' ")
+            strSQL.AppendLine("B.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")
             strSQL.AppendLine("WHERE  ")
             strSQL.AppendLine("B.DATA_NO = " & PI_DataNo & " AND  ")
             ' Only product lines that carry a lot get an R33 row.
@@ -113,7 +113,7 @@ Partial Public Class CLS_D65_Mac
 
             rtn = _sqlExecutor.ExecuteAdapter(strSQL.ToString, ds, "D67")
             Select Case rtn
-                Case CommonDefinitions.Com01Err.Ok, CommonDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv
 
                 Case Else
                     PO_ErrMsg = "データの読み込みに失敗しました(LOT管理テーブル更新用製品ﾃﾞｰﾀ)"
@@ -259,12 +259,12 @@ Partial Public Class CLS_D65_Mac
                     ' Any failed INSERT leaves through Exit Function with the result still -255.
                     ' Rows already inserted for earlier product lines are not removed by this
                     ' method, and the Finally block still disposes ds.
-                    Case CommonDefinitions.Com01Err.Ok
-                    Case CommonDefinitions.Com01Err.PrKeyErr
+                    Case Com01Def.Com01Err.Ok
+                    Case Com01Def.Com01Err.PrKeyErr
                         PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbCrLf & _
                                     "(Lot管理ﾃｰﾌﾞﾙ　加工データNo[" & PI_DataNo & "])"
                         Exit Function
-                    Case CommonDefinitions.Com01Err.LockErr
+                    Case Com01Def.Com01Err.LockErr
                         PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbCrLf & _
                                     "(Lot管理ﾃｰﾌﾞﾙ　加工データNo[" & PI_DataNo & "])"
                         Exit Function
@@ -277,7 +277,7 @@ Partial Public Class CLS_D65_Mac
 
 
             '== 終了処理 ==
-            Insert_R33_LOT = CommonDefinitions.Com01Err.Ok
+            Insert_R33_LOT = Com01Def.Com01Err.Ok
 
         Catch ex As Exception
             ' Frame 0 of a trace created here is this method, so the message names this class and
@@ -309,7 +309,7 @@ Partial Public Class CLS_D65_Mac
         ' Stays -255 unless the DELETE returns Ok.
         Delete_R33_LOT = -255
 
-        Dim rtn As CommonDefinitions.Com01Err
+        Dim rtn As Com01Def.Com01Err
         Dim strSQL As New StringBuilder
 
         Try
@@ -329,9 +329,9 @@ Partial Public Class CLS_D65_Mac
 
             ' A primary-key result has no case of its own here and falls to Case Else.
             Select Case rtn
-                Case CommonDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
 
-                Case CommonDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。"
                     PO_ErrMsg = PO_ErrMsg & vbCrLf & "(Lot管理ﾃｰﾌﾞﾙ　加工データNo[" & PI_DataNo & "])"
                     Exit Function
@@ -343,7 +343,7 @@ Partial Public Class CLS_D65_Mac
             End Select
 
             '== 終了処理 ==
-            Delete_R33_LOT = CommonDefinitions.Com01Err.Ok
+            Delete_R33_LOT = Com01Def.Com01Err.Ok
 
         Catch ex As Exception
             ' Frame 0 of a trace created here is this method, so the message names this class and
@@ -543,7 +543,7 @@ Partial Public Class CLS_D65_Mac
         Public Hin_JUR_HGEN_TNK_NUKI As Decimal  ' 製品マスタの重量参考原単価(抜)
         Public Hin_SUR_ZAI_TNK As Decimal        ' 製品マスタの数量在庫単価
         Public Hin_JUR_ZAI_TNK As Decimal        ' 製品マスタの重量在庫単価
-        Public Hin_ZAIKO_YOUHI As StockNeedFlag  ' 製品マスタの在庫要否区分  0:在庫不要, 1:在庫要
+        Public Hin_ZAIKO_YOUHI As genmZaikoYouhi  ' 製品マスタの在庫要否区分  0:在庫不要, 1:在庫要
         Public Hin_GENKA_HOU As genmGenkaHou     ' 製品マスタの原価方法      0:総平均法, 1:移動平均法, 2:予定価格法, 3:標準原価法,4:個別原価法
         Public Hin_SUR_KANRI_KBN As genmSurKanriKbn 'F 製品マスタの数量管理区分 0:数量管理, 1:数量管理しない
         Public Hin_KNG_HSU_FL As genmKngHsuFl    ' 製品マスタの金額計算区分  0:切り捨て, 1:切り上げ, 2:四捨五入
@@ -594,7 +594,7 @@ Partial Public Class CLS_D65_Mac
             Hin_JUR_HGEN_TNK_NUKI = 0                   ' 製品マスタの重量参考原単価(抜)
             Hin_SUR_ZAI_TNK = 0                         ' 製品マスタの数量在庫単価
             Hin_JUR_ZAI_TNK = 0                         ' 製品マスタの重量在庫単価
-            Hin_ZAIKO_YOUHI = StockNeedFlag.NotNeed     ' 製品マスタの在庫要否区分  0:在庫不要, 1:在庫要
+            Hin_ZAIKO_YOUHI = genmZaikoYouhi.NotNeed     ' 製品マスタの在庫要否区分  0:在庫不要, 1:在庫要
             Hin_GENKA_HOU = genmGenkaHou.StandardCost   ' 製品マスタの原価方法      0:総平均法, 1:移動平均法, 2:予定価格法, 3:標準原価法,4:個別原価法
             Hin_SUR_KANRI_KBN = genmSurKanriKbn.KanriSur 'F 製品マスタの数量管理区分 0:数量管理, 1:数量管理しない
             Hin_KNG_HSU_FL = genmKngHsuFl.Down          ' 製品マスタの金額計算区分  0:切り捨て, 1:切り上げ, 2:四捨五入
@@ -671,7 +671,7 @@ Partial Public Class CLS_D65_Mac
         Public Hin_JUR_HGEN_TNK_NUKI As Decimal ' 製品マスタの重量参考原単価(抜)
         Public Hin_SUR_ZAI_TNK As Decimal       ' 製品マスタの数量在庫単価
         Public Hin_JUR_ZAI_TNK As Decimal       ' 製品マスタの重量在庫単価
-        Public Hin_ZAIKO_YOUHI As StockNeedFlag ' 製品マスタの在庫要否区分  0:在庫不要, 1:在庫要
+        Public Hin_ZAIKO_YOUHI As genmZaikoYouhi ' 製品マスタの在庫要否区分  0:在庫不要, 1:在庫要
         Public Hin_GENKA_HOU As genmGenkaHou    ' 製品マスタの原価方法      0:総平均法, 1:移動平均法, 2:予定価格法, 3:標準原価法,4:個別原価法
         Public Hin_SUR_KANRI_KBN As genmSurKanriKbn 'F 製品マスタの数量管理区分 0:数量管理, 1:数量管理しない
         Public Hin_KNG_HSU_FL As genmKngHsuFl   ' 製品マスタの金額計算区分  0:切り捨て, 1:切り上げ, 2:四捨五入
@@ -745,7 +745,7 @@ Partial Public Class CLS_D65_Mac
             Hin_JUR_HGEN_TNK_NUKI = 0                   ' 製品マスタの重量参考原単価(抜)
             Hin_SUR_ZAI_TNK = 0                         ' 製品マスタの数量在庫単価
             Hin_JUR_ZAI_TNK = 0                         ' 製品マスタの重量在庫単価
-            Hin_ZAIKO_YOUHI = StockNeedFlag.NotNeed     ' 製品マスタの在庫要否区分  0:在庫不要, 1:在庫要
+            Hin_ZAIKO_YOUHI = genmZaikoYouhi.NotNeed     ' 製品マスタの在庫要否区分  0:在庫不要, 1:在庫要
             Hin_GENKA_HOU = genmGenkaHou.StandardCost   ' 製品マスタの原価方法      0:総平均法, 1:移動平均法, 2:予定価格法, 3:標準原価法,4:個別原価法
             Hin_SUR_KANRI_KBN = genmSurKanriKbn.KanriSur 'F 製品マスタの数量管理区分 0:数量管理, 1:数量管理しない
             Hin_KNG_HSU_FL = genmKngHsuFl.Down          ' 製品マスタの金額計算区分  0:切り捨て, 1:切り上げ, 2:四捨五入

@@ -144,7 +144,7 @@ Partial Public Class CLS_D65_Mac
     '採番
     Private Structure typSaiban
         Dim DATA_NO As Integer
-        Dim SAIBANHOU As CostDefinitions.genmSaibanHou
+        Dim SAIBANHOU As FKDef.genmSaibanHou
         Dim DEN_NO As Integer
         Dim MIN_NO As Integer
         Dim MAX_NO As Integer

@@ -1,6 +1,6 @@
 Partial Public Class CLS_D65_Mac
     Private Const C_CLASS_NAME As String = "CLS_D65_Mac"
-    Private _sqlExecutor As SqlRunner   '共通クラス
+    Private _sqlExecutor As Com01   '共通クラス
 
 #Region "変数・定数・構造体"
 
@@ -13,7 +13,7 @@ Partial Public Class CLS_D65_Mac
     '   戻り値 :なし
     '   機能説明:コンストラクタ
     '----------------------------------------------------------------
-    Public Sub New(ByRef PI_Com01 As SqlRunner)
+    Public Sub New(ByRef PI_Com01 As Com01)
         If PI_Com01 Is Nothing Then
             Throw New Exception(C_CLASS_NAME & "初期化エラー " & " PI_Com01がNothingです")
         End If
@@ -44,7 +44,7 @@ Partial Public Class CLS_D65_Mac
 
         Dim strsql As String
         Dim intRtn As Integer = -255
-        Dim sysErrMsg As CommonDefinitions.Com01Err '処理結果
+        Dim sysErrMsg As Com01Def.Com01Err '処理結果
 
         Dim MacdDs As DataSet = Nothing
         Dim zaiDs As DataSet = Nothing
@@ -67,9 +67,9 @@ Partial Public Class CLS_D65_Mac
             strsql = MakeSqlRead(PI_GetHdOnly)
             MacdDs = New DataSet()
             sysErrMsg = _sqlExecutor.ExecuteAdapter(strsql, MacdDs, "")
-            If sysErrMsg = CommonDefinitions.Com01Err.Inv Then
+            If sysErrMsg = Com01Def.Com01Err.Inv Then
                 Return 15
-            ElseIf sysErrMsg <> CommonDefinitions.Com01Err.Ok Then
+            ElseIf sysErrMsg <> Com01Def.Com01Err.Ok Then
                 '読込み・拡張子不正以外のエラー
                 PO_ErrMsg = "加工データの読み込みに失敗しました。"
                 Return intRtn
@@ -96,7 +96,7 @@ Partial Public Class CLS_D65_Mac
             zaiDs = New DataSet()
             sysErrMsg = _sqlExecutor.ExecuteAdapter(strsql, zaiDs, "")
             Select Case sysErrMsg
-                Case CommonDefinitions.Com01Err.Ok, CommonDefinitions.Com01Err.Inv '正常終了、データなし
+                Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv '正常終了、データなし
                     With zaiDs.Tables(0)
                         Dim dRow As DataRow
                         For intno As Integer = 0 To .Rows.Count - 1
@@ -114,7 +114,7 @@ Partial Public Class CLS_D65_Mac
             lorRerayDs = New DataSet()
             sysErrMsg = _sqlExecutor.ExecuteAdapter(strsql, lorRerayDs, "")
             Select Case sysErrMsg
-                Case CommonDefinitions.Com01Err.Ok, CommonDefinitions.Com01Err.Inv '正常終了、データなし
+                Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv '正常終了、データなし
                     With lorRerayDs.Tables(0)
                         For PO_inti As Integer = 0 To PO_Struct.DetailLines.Count - 1
                             MacdStr = PO_Struct.DetailLines(PO_inti)
@@ -192,7 +192,7 @@ Partial Public Class CLS_D65_Mac
 
         Dim strsql As String
         Dim intRtn As Integer = -255
-        Dim sysErrMsg As CommonDefinitions.Com01Err '処理結果
+        Dim sysErrMsg As Com01Def.Com01Err '処理結果
 
         Dim MacDs As DataSet = Nothing
 
@@ -214,9 +214,9 @@ Partial Public Class CLS_D65_Mac
             MacDs = New DataSet()
             sysErrMsg = _sqlExecutor.ExecuteAdapter(strsql, MacDs, "")
 
-            If sysErrMsg = CommonDefinitions.Com01Err.Inv Then
+            If sysErrMsg = Com01Def.Com01Err.Inv Then
                 Return 15
-            ElseIf sysErrMsg <> CommonDefinitions.Com01Err.Ok Then
+            ElseIf sysErrMsg <> Com01Def.Com01Err.Ok Then
                 '読込み・拡張子不正以外のエラー
                 PO_ErrMsg = "加工データの読み込みに失敗しました。"
                 Return intRtn

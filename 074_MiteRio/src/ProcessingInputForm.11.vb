@@ -15,7 +15,7 @@ Partial Public Class ProcessingInputForm
         ' The result stays -255 unless a Return 0 is reached. A read failure, which leaves by Exit
         ' Try, and any exception both return -255 with PO_ErrMsg filled in.
         SkipSetting_By_C11_KOUMOKU = -255
-        Dim oRet As CommonDefinitions.Com01Err
+        Dim oRet As Com01Def.Com01Err
         Dim sSQL As String
         Dim dsSkip As System.Data.DataSet = Nothing
 
@@ -37,8 +37,8 @@ Partial Public Class ProcessingInputForm
 
             dsSkip = New System.Data.DataSet
             oRet = gcnnMain.ExecuteAdapter(sSQL, dsSkip, "")
-            If oRet <> CommonDefinitions.Com01Err.Nml Then
-                If oRet = CommonDefinitions.Com01Err.Inv Then
+            If oRet <> Com01Def.Com01Err.Ok Then
+                If oRet = Com01Def.Com01Err.Inv Then
                     ' An Inv result counts as "no skip rows" and returns success at once. No tab
                     ' stop, flag or grid column is changed, and m_InitFocus is not assigned on
                     ' this path.

@@ -633,7 +633,7 @@ Partial Public Class ProcessingInputForm
     ''' </summary>
     Private Function GetHinCd(ByRef PO_ErrMsg As String) As Integer
         GetHinCd = -255
-        Dim ctlCls As CommonDefinitions.Com01Err
+        Dim ctlCls As Com01Def.Com01Err
         Dim strSqlStr As String
         Dim ds As DataSet = Nothing
         Try
@@ -647,14 +647,14 @@ Partial Public Class ProcessingInputForm
             ctlCls = FK01.gcnnMain.ExecuteAdapter(strSqlStr, ds, "")
 
             Select Case ctlCls
-                Case CommonDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     '予測用商品コードの取得
                     txtEditorStr_Cd.AutoCompleteCustomSource.Clear()
                     For i As Integer = 0 To ds.Tables(0).Rows.Count - 1
                         txtEditorStr_Cd.AutoCompleteCustomSource.Add(CStr(ds.Tables(0).Rows(i).Item("HIN_CD")).ToString)
                     Next
 
-                Case CommonDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     Return 15
                 Case Else
                     PO_ErrMsg = "予測用商品ｺｰﾄﾞの取得に失敗しました。"

@@ -63,11 +63,11 @@ Partial Public Class ProcessingInputForm
                 'SQL発行
                 ds = New DataSet
                 Select Case gcnnMain.ExecuteAdapter(strSQL.ToString, ds, "")
-                    Case CommonDefinitions.Com01Err.Ok
+                    Case Com01Def.Com01Err.Ok
                         ' Only the first row is read. The DESC order makes it the nearest lower
                         ' slip number, and Inv is the no-row case handled below.
                         strNewNo = CStr(ds.Tables(0).Rows(0).Item("DEN_NO"))
-                    Case CommonDefinitions.Com01Err.Inv
+                    Case Com01Def.Com01Err.Inv
                         strErrMsg = "一番前の伝票です。"
                         ' Exit Sub inside Try still runs Finally, and Finally shows strErrMsg, so
                         ' this message reaches the user even though no MessageBox call appears
@@ -93,10 +93,10 @@ Partial Public Class ProcessingInputForm
                 'SQL発行
                 ds = New DataSet
                 Select Case gcnnMain.ExecuteAdapter(strSQL.ToString, ds, "")
-                    Case CommonDefinitions.Com01Err.Ok
+                    Case Com01Def.Com01Err.Ok
                         ' The ASC order makes the first row the nearest higher slip number.
                         strNewNo = CStr(ds.Tables(0).Rows(0).Item("DEN_NO"))
-                    Case CommonDefinitions.Com01Err.Inv
+                    Case Com01Def.Com01Err.Inv
                         strErrMsg = "一番後の伝票です。"
                         Exit Sub
                     Case Else

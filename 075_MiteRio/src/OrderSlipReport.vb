@@ -490,7 +490,7 @@ Module OrderSlipReport
             PO_ErrMsg = ""
 
             ERR_NUM = gcnnMain.BeginTrans
-            If ERR_NUM <> Com01Def.Com01Err.Success Then
+            If ERR_NUM <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Try
             End If
@@ -512,7 +512,7 @@ Module OrderSlipReport
                     Case Com01Def.Com01Err.LockErr
                         PO_ErrMsg = "他の端末または他の処理で処理中のため更新できません（受注データNo= " & JDataNo & "）"
                         Exit Try
-                    Case Com01Def.Com01Err.Success
+                    Case Com01Def.Com01Err.Ok
                     Case Com01Def.Com01Err.Inv
                         PO_ErrMsg = "他の端末または他の処理により削除されています（受注データNo= " & JDataNo & "）"
                         Exit Try
@@ -529,7 +529,7 @@ Module OrderSlipReport
                 SQL.AppendLine("UPDATE D06_JYU_HD SET SYUKKODEN_FL = 1 WHERE JDATA_NO = " & JDataNo & " AND KAISYA_CD = '" & gstrKaiCd & "'")
 
                 ERR_NUM = gcnnMain.RunSql(SQL.ToString, 0)
-                If ERR_NUM <> Com01Def.Com01Err.Success Then
+                If ERR_NUM <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "注文請書発行フラグの更新に失敗しました（受注データNo= " & JDataNo & "）"
                     Exit Try
                 End If

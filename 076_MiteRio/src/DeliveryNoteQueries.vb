@@ -734,7 +734,7 @@ Module DeliveryNoteQueries
             'トランザクション　開始
             '------------------------------------------------------------
             Com01Err = gcnnMain.BeginTrans
-            If Com01Err <> Com01Def.Com01Err.Success Then
+            If Com01Err <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Function
             End If
@@ -753,7 +753,7 @@ Module DeliveryNoteQueries
                 stbSQL.AppendLine("SELECT CNTER FROM D11_URI_HD WHERE DATA_NO = " & strDataNo & " AND KAISYA_CD = '" & gstrKaiCd & "'")
                 ds = New DataSet
                 Com01Err = gcnnMain.ExecuteAdapter(stbSQL.ToString, ds, "")
-                If Com01Err = Com01Def.Com01Err.Success Then
+                If Com01Err = Com01Def.Com01Err.Ok Then
                 ElseIf Com01Err = Com01Def.Com01Err.LockErr Then
                     PO_ErrMsg = "他の端末または他の処理で処理中のため更新できません（売上データNo= " & strDataNo & "）"
                     Exit Function
@@ -780,7 +780,7 @@ Module DeliveryNoteQueries
                 'SQL文の実行
                 '------------------------------------------------------------
                 Com01Err = gcnnMain.RunSql(stbSQL.ToString, p_intRecCnt)
-                If Com01Err <> Com01Def.Com01Err.Success Then
+                If Com01Err <> Com01Def.Com01Err.Ok Then
                     'エラー
                     PO_ErrMsg = "納品書発行フラグの更新に失敗しました"
                     Exit Function
@@ -845,7 +845,7 @@ Module DeliveryNoteQueries
             'トランザクション　開始
             '------------------------------------------------------------
             Com01Err = gcnnMain.BeginTrans
-            If Com01Err <> Com01Def.Com01Err.Success Then
+            If Com01Err <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Function
             End If
@@ -859,7 +859,7 @@ Module DeliveryNoteQueries
             stbSQL.AppendLine("SELECT CNTER FROM D11_URI_HD WHERE DATA_NO = " & strDataNo & " AND KAISYA_CD = '" & gstrKaiCd & "'")
             ds = New DataSet
             Com01Err = gcnnMain.ExecuteAdapter(stbSQL.ToString, ds, "")
-            If Com01Err = Com01Def.Com01Err.Success Then
+            If Com01Err = Com01Def.Com01Err.Ok Then
             ElseIf Com01Err = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他の端末または他の処理で処理中のため更新できません（売上データNo= " & strDataNo & "）"
                 Exit Function
@@ -884,7 +884,7 @@ Module DeliveryNoteQueries
             'SQL文の実行
             '------------------------------------------------------------
             Com01Err = gcnnMain.RunSql(stbSQL.ToString, p_intRecCnt)
-            If Com01Err <> Com01Def.Com01Err.Success Then
+            If Com01Err <> Com01Def.Com01Err.Ok Then
                 'エラー
                 PO_ErrMsg = "納品書発行フラグの更新に失敗しました"
                 Exit Function

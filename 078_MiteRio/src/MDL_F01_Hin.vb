@@ -129,7 +129,7 @@ Module MDL_F01_Hin
 
             m_frmSyori.SetBarValue(strLines.Length, 0, 0)
 
-            If gcnnMain.BeginTrans() <> Com01Def.Com01Err.Norm Then
+            If gcnnMain.BeginTrans() <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Try
             End If
@@ -667,7 +667,7 @@ Module MDL_F01_Hin
                             If wkCode < Com01Def.FUNCTION_NORMAL_CODE Then
                                 Exit Try
                             End If
-                        ElseIf wkCode = Com01Def.Com01Err.NoMyRec Then
+                        ElseIf wkCode = Com01Def.Com01Err.Inv Then
                             m_existMyRec = False
                         Else
                             Exit Try
@@ -2740,7 +2740,7 @@ Module MDL_F01_Hin
             sSql.AppendLine(" SELECT KANSEIHIN_CD FROM D61_PRD_HD WHERE KAISYA_CD='" & Replace(gstrKaiCd, "'", "''") & "'  ")
 
             RtnErr = gcnnMain.ExecuteAdapter(sSql.ToString(), ds, "")
-            If RtnErr <> Com01Def.Com01Err.Norm Then
+            If RtnErr <> Com01Def.Com01Err.Ok Then
                 If RtnErr = Com01Def.Com01Err.Inv Then
                     RtnCode = 15
                     Exit Try
@@ -2803,7 +2803,7 @@ Module MDL_F01_Hin
             sSql.AppendLine(" SELECT HIN_CD FROM D62_PRD_BD WHERE KAISYA_CD='" & Replace(gstrKaiCd, "'", "''") & "'  ")
 
             RtnErr = gcnnMain.ExecuteAdapter(sSql.ToString(), ds, "")
-            If RtnErr <> Com01Def.Com01Err.Norm Then
+            If RtnErr <> Com01Def.Com01Err.Ok Then
                 If RtnErr = Com01Def.Com01Err.Inv Then
                     RtnCode = 15
                     Exit Try

@@ -573,7 +573,7 @@ Partial Module CostRecalcModule
         ' The result starts as -255, so any exit before success, including an exception, reports
         ' -255. Only the no-data path and a full read set 0.
         SetCutList = -255
-        Dim L_Ret As DbDefinitions.Com01Err
+        Dim L_Ret As Com01Def.Com01Err
         Dim L_Ds As DataSet = Nothing
         Dim L_Cut As New CutRecord
 
@@ -586,9 +586,9 @@ Partial Module CostRecalcModule
             '検索を行います
             L_Ds = New DataSet
             L_Ret = gcnnMain.ExecuteAdapter(PI_Sql, L_Ds, "")
-            If L_Ret <> DbDefinitions.Com01Err.Nml Then
+            If L_Ret <> Com01Def.Com01Err.Ok Then
                 '検索データがない場合
-                If L_Ret = DbDefinitions.Com01Err.Inv Then
+                If L_Ret = Com01Def.Com01Err.Inv Then
                     SetCutList = 0
                 Else
                     PO_ErrMsg = "切断データの読み込みに失敗しました。"

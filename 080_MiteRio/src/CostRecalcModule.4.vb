@@ -55,7 +55,7 @@ Partial Module CostRecalcModule
         ' again.
         SetNskList = -255
 
-        Dim iRet As DbDefinitions.Com01Err
+        Dim iRet As Com01Def.Com01Err
 
         Dim ds As DataSet = Nothing
 
@@ -75,7 +75,7 @@ Partial Module CostRecalcModule
             If iRet <> 0 Then
                 ' Inv is not treated as a failure: it returns 0 with an empty list, an empty
                 ' message and a flag of 0.
-                If (iRet = DbDefinitions.Com01Err.Inv) Then
+                If (iRet = Com01Def.Com01Err.Inv) Then
 
                     Return 0
 
@@ -205,7 +205,7 @@ Partial Module CostRecalcModule
 
         SetUriList = -255
 
-        Dim iRet As DbDefinitions.Com01Err
+        Dim iRet As Com01Def.Com01Err
 
         Dim ds As DataSet = Nothing
 
@@ -221,7 +221,7 @@ Partial Module CostRecalcModule
             iRet = AppGlobals.gcnnMain.ExecuteAdapter(PI_Sql, ds, "")
 
             If iRet <> 0 Then
-                If (iRet = DbDefinitions.Com01Err.Inv) Then
+                If (iRet = Com01Def.Com01Err.Inv) Then
 
                     Return 0
 
@@ -326,7 +326,7 @@ Partial Module CostRecalcModule
 
         SetPrdList = -255
 
-        Dim iRet As DbDefinitions.Com01Err
+        Dim iRet As Com01Def.Com01Err
 
         Dim ds As DataSet = Nothing
 
@@ -343,7 +343,7 @@ Partial Module CostRecalcModule
             iRet = AppGlobals.gcnnMain.ExecuteAdapter(PI_Sql, ds, "")
 
             If iRet <> 0 Then
-                If (iRet = DbDefinitions.Com01Err.Inv) Then
+                If (iRet = Com01Def.Com01Err.Inv) Then
 
                     Return 0
 
@@ -464,7 +464,7 @@ Partial Module CostRecalcModule
 
         SetMacZaiList = -255
 
-        Dim iRet As DbDefinitions.Com01Err
+        Dim iRet As Com01Def.Com01Err
 
         Dim ds As DataSet = Nothing
 
@@ -482,7 +482,7 @@ Partial Module CostRecalcModule
 
 
             If iRet <> 0 Then
-                If (iRet = DbDefinitions.Com01Err.Inv) Then
+                If (iRet = Com01Def.Com01Err.Inv) Then
 
                     Return 0
 

@@ -20,7 +20,7 @@ Partial Module CostRecalcModule
         'マキエ・ボディデータリスト読み込み用
 
         Dim intRtn As Integer = -255
-        Dim ComErr As DbDefinitions.Com01Err
+        Dim ComErr As Com01Def.Com01Err
         Dim P_Ds As DataSet = Nothing                                     'プログラム用データセット
 
         Dim tmpMacHd As typMacHd = Nothing
@@ -35,8 +35,8 @@ Partial Module CostRecalcModule
 
             ComErr = gcnnMain.ExecuteAdapter(PI_Sql, P_Ds, "")
 
-            If (ComErr <> DbDefinitions.Com01Err.Ok) Then
-                If (ComErr = DbDefinitions.Com01Err.Inv) Then
+            If (ComErr <> Com01Def.Com01Err.Ok) Then
+                If (ComErr = Com01Def.Com01Err.Inv) Then
                     intRtn = 0
                 Else
                     PO_ErrMsg = "加工（ﾎﾞﾃﾞｨ）データの読み込みに失敗しました。"
@@ -193,7 +193,7 @@ Partial Module CostRecalcModule
         'を行う
 
         Dim intRtn As Integer = -255
-        Dim ComErr As DbDefinitions.Com01Err
+        Dim ComErr As Com01Def.Com01Err
         Dim sb As New StringBuilder
 
         Try
@@ -305,7 +305,7 @@ Partial Module CostRecalcModule
             ComErr = gcnnMain.ExecuteAdapter(strSql_Ruikei, _cumulativeDataSet, "")
 
             Select Case ComErr
-                Case DbDefinitions.Com01Err.Ok, DbDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv
                     intRtn = 0
 
                 Case Else
@@ -463,7 +463,7 @@ Partial Module CostRecalcModule
         '指定営業日時点で、仕入計上を行った最終単価を取得する
 
         Dim intRtn As Integer = -255
-        Dim ComErr As DbDefinitions.Com01Err
+        Dim ComErr As Com01Def.Com01Err
 
         Dim P_Ds As DataSet = Nothing                                     'プログラム用データセット
         Dim sb As New StringBuilder
@@ -509,9 +509,9 @@ Partial Module CostRecalcModule
             P_Ds = New DataSet
             ComErr = gcnnMain.ExecuteAdapter(sb.ToString, P_Ds, "")
 
-            If ComErr <> DbDefinitions.Com01Err.Ok Then
+            If ComErr <> Com01Def.Com01Err.Ok Then
                 ' With no data the result is 0 and PO_Tanka stays 0.
-                If ComErr = DbDefinitions.Com01Err.Inv Then
+                If ComErr = Com01Def.Com01Err.Inv Then
                     intRtn = 0
                     Exit Try
 

@@ -33,7 +33,7 @@ Partial Module CostRecalcModule
         Dim iSvcRet As Integer
         Dim ds As DataSet = Nothing
         Dim Ds1 As DataSet = Nothing
-        Dim Ret As DbDefinitions.Com01Err
+        Dim Ret As Com01Def.Com01Err
         Dim bCommited As Boolean = False
         Dim cfrm As ProgressDialog = Nothing
         Dim dtYukoDateFrom As DateTime = DateConverter.Com06_ToDate(g_strKikanFrom, DateConverter.DATESTR_TYPE.YMD)
@@ -87,7 +87,7 @@ Partial Module CostRecalcModule
                 Select Case iSvcRet
                     ' Inv is accepted alongside Ok. Any other result stops before the transaction
                     ' starts, so nothing needs rolling back.
-                    Case DbDefinitions.Com01Err.Ok, DbDefinitions.Com01Err.Inv
+                    Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv
                     Case Else
                         PO_ErrMsg = "月別平均単価の取得に失敗しました"
                         Exit Try
@@ -99,7 +99,7 @@ Partial Module CostRecalcModule
             ' ----トランザクション開始 --------------------------------------------------
             Ret = gcnnMain.BeginTrans()
 
-            If Ret <> DbDefinitions.Com01Err.Ok Then
+            If Ret <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Try
             End If

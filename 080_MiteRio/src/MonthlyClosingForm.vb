@@ -31,7 +31,7 @@ Public Class MonthlyClosingForm
 
         ' InitializeComponent() 呼び出しの後で初期化を追加します。
         Dim ds As DataSet = Nothing
-        Dim Com01ERR As DbDefinitions.Com01Err
+        Dim Com01ERR As Com01Def.Com01Err
         Try
             Me.Text = Me.lblFrmTitle.Text
             MyBase.titleMenu.Visible = True
@@ -47,11 +47,11 @@ Public Class MonthlyClosingForm
                                                      ds, "")
 
             Select Case Com01ERR
-                Case DbDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     ' Reads the first row. A non-numeric UNYO_VAL throws and ends in the Catch
                     ' below.
                     MDL_Main.nCALC_GENKA_KAISUU = CType(ds.Tables(0).Rows(0).Item("UNYO_VAL"), Integer)
-                Case DbDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     ' For Inv the setting row is inserted with a count of 1, and that count is
                     ' used now.
                     Com01ERR = AppGlobals.gcnnMain.RunSql("INSERT INTO C15_UNYO (KAISYA_CD,PG_ID,UNYO_KEY,UNYO_VAL) VALUES ('" & AppGlobals.gstrKaiCd.Replace("'", "''") & "','" & AppGlobals.gstrPgID.Replace("'", "''") & "','CALC_GENKA_KAISUU','1')", 0)

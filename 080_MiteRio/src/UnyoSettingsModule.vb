@@ -106,7 +106,7 @@ Module UnyoSettingsModule
         Dim ds As New DataSet
         Dim strTmp As String
         ' Ret keeps the enum value so Inv can be told apart from other failures.
-        Dim Ret As DbDefinitions.Com01Err
+        Dim Ret As Com01Def.Com01Err
 
         Try
 
@@ -146,7 +146,7 @@ Module UnyoSettingsModule
             If Ret <> 0 Then
                 ' Inv returns 15 with no message; any other failure keeps -255 and sets the
                 ' message.
-                If Ret = DbDefinitions.Com01Err.Inv Then
+                If Ret = Com01Def.Com01Err.Inv Then
                     '例外処理：仕入・売上
                     RtnCode = 15
                 Else

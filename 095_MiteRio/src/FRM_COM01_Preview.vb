@@ -46,7 +46,7 @@ Public Class FRM_COM01_Preview
             ' Reads the printer from section Printer, key IniPrinter, of the settings file; if
             ' empty, the XPS Document Writer is used. SetDocument replaces this printer whenever
             ' m_PrinterNm is not blank.
-            Call IniFileAccess.Com05_IniGet(AppGlobals.gstrMyIniFullPath, "Printer", "IniPrinter", strIniPrinter)
+            Call Com05.Com05_IniGet(FK01.gstrMyIniFullPath, "Printer", "IniPrinter", strIniPrinter)
             If strIniPrinter = "" Then
                 .SetPrinter(False, "Microsoft XPS Document Writer")
             Else

@@ -463,7 +463,7 @@ Partial Public Module FK01
 
             ds_Rec = New DataSet
             if_ErrorStatus = gcnnMain.ExecuteAdapter(str_Sql, ds_Rec, "")
-            If if_ErrorStatus <> Com01Def.Com01Err.Suc Then
+            If if_ErrorStatus <> Com01Def.Com01Err.Ok Then
                 If if_ErrorStatus = Com01Def.Com01Err.Inv Then
                     IntRet = 15
                     PO_ErrMsg = "販売年度マスタに指定年度のデータがありません。"
@@ -535,7 +535,7 @@ Partial Public Module FK01
             str_Sql = str_Sql & "ORDER BY SETL_YMD DESC"
 
             if_ErrorStatus = gcnnMain.ExecuteAdapter(str_Sql, PO_ds, "")
-            If if_ErrorStatus <> Com01Def.Com01Err.Suc Then
+            If if_ErrorStatus <> Com01Def.Com01Err.Ok Then
                 If if_ErrorStatus = Com01Def.Com01Err.Inv Then
                     PO_ErrMsg = "販売年度マスタにデータがありません。"
                 Else
@@ -601,7 +601,7 @@ Partial Public Module FK01
             '
             ds_Rec = New DataSet
             if_ErrorStatus = gcnnMain.ExecuteAdapter(str_Sql, ds_Rec, "")
-            If if_ErrorStatus <> Com01Def.Com01Err.Suc And if_ErrorStatus <> Com01Def.Com01Err.Inv Then
+            If if_ErrorStatus <> Com01Def.Com01Err.Ok And if_ErrorStatus <> Com01Def.Com01Err.Inv Then
                 PO_ErrMsg = "プログラムテーブルの読み込みに失敗しました。"
                 Return IntRet
             End If
@@ -652,7 +652,7 @@ Partial Public Module FK01
             '
             ds_Rec_1 = New DataSet
             if_ErrorStatus = gcnnMain.ExecuteAdapter(str_Sql, ds_Rec_1, "")
-            If if_ErrorStatus <> Com01Def.Com01Err.Suc And if_ErrorStatus <> Com01Def.Com01Err.Inv Then
+            If if_ErrorStatus <> Com01Def.Com01Err.Ok And if_ErrorStatus <> Com01Def.Com01Err.Inv Then
                 PO_ErrMsg = "担当者権限マスタの読み込みに失敗しました。"
                 Return IntRet
             End If
@@ -715,7 +715,7 @@ Partial Public Module FK01
 
             ds_Rec = New DataSet
             if_ErrorStatus = gcnnMain.ExecuteAdapter(str_Sql, ds_Rec, "")
-            If if_ErrorStatus <> Com01Def.Com01Err.Suc And if_ErrorStatus <> Com01Def.Com01Err.Inv Then
+            If if_ErrorStatus <> Com01Def.Com01Err.Ok And if_ErrorStatus <> Com01Def.Com01Err.Inv Then
                 PO_ErrMsg = "プログラムテーブルの読み込みに失敗しました。"
                 Return IntRet
             End If

@@ -4,11 +4,6 @@ Partial Module FK01
 
 #Region " 定数宣言 "
 
-    Public Const GC_KENGEN_MASK_DELETE As Integer = &H10    '[削除可能]ビットマスク
-    Public Const GC_KENGEN_MASK_EXPORT As Integer = &H20    '[出力可能]ビットマスク
-    Public Const GC_KENGEN_MASK_PRINT As Integer = &H40     '[印刷可能]ビットマスク
-    Public Const GC_KENGEN_MASK_EXCEL As Integer = &H80     '[エクセル出力可能]ビットマスク
-    Public Const GC_KENGEN_MASK_SYOKAI As Integer = &H100   '[照会可能]ビットマスク
 
 #End Region
 

@@ -5,15 +5,6 @@ Imports System.IO
 
 Partial Public Module FK01
 
-    ''' <summary>
-    ''' SQL文字列リテラル用に引用符を二重化
-    ''' </summary>
-    Private Function FK01_SqlText(ByVal PI_Val As String) As String
-        If PI_Val Is Nothing Then
-            Return ""
-        End If
-        Return PI_Val.Replace("'", "''")
-    End Function
 
     Public Function FK01_GetUnyoInfo(ByVal PI_PgId As String, ByVal PI_TanCd As String, ByVal PI_UnyoKey As String, ByRef PO_Unyo As List(Of FK01.gtypUnyoInfo), ByRef PO_ErrMsg As String) As Integer
         Dim objRet As Com01Def.Com01Err

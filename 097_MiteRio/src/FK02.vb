@@ -916,7 +916,7 @@ Public Module FK02
                 ' Only Com01Err.Inv maps to 15 with no message. Any other non-Nml result sets the
                 ' read-failure text and keeps -255.
                 rrtnSQL = FK01.gcnnMain.ExecuteAdapter(rstrSQL, rdtsFK02List, "")
-                If rrtnSQL <> Com01Err.Nml Then
+                If rrtnSQL <> Com01Err.Ok Then
                     If rrtnSQL = Com01Err.Inv Then
                         rintRtn = 15
                     Else
@@ -1044,7 +1044,7 @@ Public Module FK02
             Else
                 rdtsFK02List = New DataSet
                 rrtnSQL = FK01.gcnnMain.ExecuteAdapter(rstrSQL, rdtsFK02List, "")
-                If rrtnSQL <> Com01Err.Nml Then
+                If rrtnSQL <> Com01Err.Ok Then
                     If rrtnSQL = Com01Err.Inv Then
                         rintRtn = 15
                     Else
@@ -1230,7 +1230,7 @@ Public Module FK02
             Else
                 rdtsFK02List = New DataSet
                 rrtnSQL = FK01.gcnnMain.ExecuteAdapter(rstrSQL, rdtsFK02List, "")
-                If rrtnSQL <> Com01Err.Nml Then
+                If rrtnSQL <> Com01Err.Ok Then
                     If rrtnSQL = Com01Err.Inv Then
                         rintRtn = 15
 
@@ -1342,7 +1342,7 @@ Public Module FK02
             Else
                 rdtsFK02List = New DataSet
                 rrtnSQL = FK01.gcnnMain.ExecuteAdapter(rstrSQL, rdtsFK02List, "")
-                If rrtnSQL <> Com01Err.Nml Then
+                If rrtnSQL <> Com01Err.Ok Then
                     If rrtnSQL = Com01Err.Inv Then
                         rintRtn = 15
 
@@ -1551,7 +1551,7 @@ Public Module FK02
             Else
                 rdtsFK02List = New DataSet
                 rrtnSQL = FK01.gcnnMain.ExecuteAdapter(rstrSQL, rdtsFK02List, "")
-                If rrtnSQL <> Com01Err.Nml Then
+                If rrtnSQL <> Com01Err.Ok Then
                     If rrtnSQL = Com01Err.Inv Then
                         rintRtn = 15
                     Else
@@ -1702,7 +1702,7 @@ Public Module FK02
             Else
                 rdtsFK02List = New DataSet
                 rrtnSQL = FK01.gcnnMain.ExecuteAdapter(rstrSQL, rdtsFK02List, "")
-                If rrtnSQL <> Com01Err.Nml Then
+                If rrtnSQL <> Com01Err.Ok Then
                     If rrtnSQL = Com01Err.Inv Then
                         rintRtn = 15
                     Else
@@ -1827,7 +1827,7 @@ Public Module FK02
             Else
                 rdtsFK02List = New DataSet
                 rrtnSQL = FK01.gcnnMain.ExecuteAdapter(rstrSQL, rdtsFK02List, "")
-                If rrtnSQL <> Com01Err.Nml Then
+                If rrtnSQL <> Com01Err.Ok Then
                     If rrtnSQL = Com01Err.Inv Then
                         rintRtn = 15
                     Else
@@ -1950,7 +1950,7 @@ Public Module FK02
             Else
                 rdtsFK02List = New DataSet
                 rrtnSQL = FK01.gcnnMain.ExecuteAdapter(rstrSQL, rdtsFK02List, "")
-                If rrtnSQL <> Com01Err.Nml Then
+                If rrtnSQL <> Com01Err.Ok Then
                     If rrtnSQL = Com01Err.Inv Then
                         rintRtn = 15
                     Else
@@ -2167,7 +2167,7 @@ Public Module FK02
             Else
                 rdtsFK02List = New DataSet
                 rrtnSQL = FK01.gcnnMain.ExecuteAdapter(rstrSQL, rdtsFK02List, "")
-                If rrtnSQL <> Com01Err.Nml Then
+                If rrtnSQL <> Com01Err.Ok Then
                     If rrtnSQL = Com01Err.Inv Then
                         rintRtn = 15
                     Else
@@ -2400,7 +2400,7 @@ Public Module FK02
             Else
                 rdtsFK02List = New DataSet
                 rrtnSQL = FK01.gcnnMain.ExecuteAdapter(rstrSQL, rdtsFK02List, "")
-                If rrtnSQL <> Com01Err.Nml Then
+                If rrtnSQL <> Com01Err.Ok Then
                     If rrtnSQL = Com01Err.Inv Then
                         rintRtn = 15
                     Else
@@ -2520,7 +2520,7 @@ Public Module FK02
             Else
                 rdtsFK02List = New DataSet
                 rrtnSQL = FK01.gcnnMain.ExecuteAdapter(rstrSQL, rdtsFK02List, "")
-                If rrtnSQL <> Com01Err.Nml Then
+                If rrtnSQL <> Com01Err.Ok Then
                     If rrtnSQL = Com01Err.Inv Then
                         rintRtn = 15
                     Else
@@ -2668,7 +2668,7 @@ Public Module FK02
             Else
                 rdtsFK02List = New DataSet
                 rrtnSQL = FK01.gcnnMain.ExecuteAdapter(rstrSQL, rdtsFK02List, "")
-                If rrtnSQL <> Com01Err.Nml Then
+                If rrtnSQL <> Com01Err.Ok Then
                     If rrtnSQL = Com01Err.Inv Then
                         rintRtn = 15
                     Else
@@ -2784,7 +2784,7 @@ Public Module FK02
             Else
                 rdtsFK02List = New DataSet
                 rrtnSQL = FK01.gcnnMain.ExecuteAdapter(rstrSQL, rdtsFK02List, "")
-                If rrtnSQL <> Com01Err.Nml Then
+                If rrtnSQL <> Com01Err.Ok Then
                     If rrtnSQL = Com01Err.Inv Then
                         rintRtn = 15
                     Else
@@ -2891,7 +2891,7 @@ Public Module FK02
             Else
                 rdtsFK02List = New DataSet
                 rrtnSQL = FK01.gcnnMain.ExecuteAdapter(rstrSQL, rdtsFK02List, "")
-                If rrtnSQL <> Com01Err.Nml Then
+                If rrtnSQL <> Com01Err.Ok Then
                     If rrtnSQL = Com01Err.Inv Then
                         rintRtn = 15
                     Else
@@ -3012,7 +3012,7 @@ Public Module FK02
             Else
                 rdtsFK02List = New DataSet
                 rrtnSQL = FK01.gcnnMain.ExecuteAdapter(rstrSQL, rdtsFK02List, "")
-                If rrtnSQL <> Com01Err.Nml Then
+                If rrtnSQL <> Com01Err.Ok Then
                     If rrtnSQL = Com01Err.Inv Then
                         rintRtn = 15
                     Else
@@ -3123,7 +3123,7 @@ Public Module FK02
             Else
                 rdtsFK02List = New DataSet
                 rrtnSQL = FK01.gcnnMain.ExecuteAdapter(rstrSQL, rdtsFK02List, "")
-                If rrtnSQL <> Com01Err.Nml Then
+                If rrtnSQL <> Com01Err.Ok Then
                     If rrtnSQL = Com01Err.Inv Then
                         rintRtn = 15
                     Else
@@ -3228,7 +3228,7 @@ Public Module FK02
             Else
                 rdtsFK02List = New DataSet
                 rrtnSQL = FK01.gcnnMain.ExecuteAdapter(rstrSQL, rdtsFK02List, "")
-                If rrtnSQL <> Com01Err.Nml Then
+                If rrtnSQL <> Com01Err.Ok Then
                     If rrtnSQL = Com01Err.Inv Then
                         rintRtn = 15
                     Else
@@ -3333,7 +3333,7 @@ Public Module FK02
             Else
                 rdtsFK02List = New DataSet
                 rrtnSQL = FK01.gcnnMain.ExecuteAdapter(rstrSQL, rdtsFK02List, "")
-                If rrtnSQL <> Com01Err.Nml Then
+                If rrtnSQL <> Com01Err.Ok Then
                     If rrtnSQL = Com01Err.Inv Then
                         rintRtn = 15
                     Else
@@ -3458,7 +3458,7 @@ Public Module FK02
             Else
                 rdtsFK02List = New DataSet
                 rrtnSQL = FK01.gcnnMain.ExecuteAdapter(rstrSQL, rdtsFK02List, "")
-                If rrtnSQL <> Com01Err.Nml Then
+                If rrtnSQL <> Com01Err.Ok Then
                     If rrtnSQL = Com01Err.Inv Then
                         rintRtn = 15
                     Else
@@ -3565,7 +3565,7 @@ Public Module FK02
             Else
                 rdtsFK02List = New DataSet
                 rrtnSQL = FK01.gcnnMain.ExecuteAdapter(rstrSQL, rdtsFK02List, "")
-                If rrtnSQL <> Com01Err.Nml Then
+                If rrtnSQL <> Com01Err.Ok Then
                     If rrtnSQL = Com01Err.Inv Then
                         rintRtn = 15
                     Else
@@ -3671,7 +3671,7 @@ Public Module FK02
             Else
                 rdtsFK02List = New DataSet
                 rrtnSQL = FK01.gcnnMain.ExecuteAdapter(rstrSQL, rdtsFK02List, "")
-                If rrtnSQL <> Com01Err.Nml Then
+                If rrtnSQL <> Com01Err.Ok Then
                     If rrtnSQL = Com01Err.Inv Then
                         rintRtn = 15
                     Else
@@ -3787,7 +3787,7 @@ Public Module FK02
             Else
                 rdtsFK02List = New DataSet
                 rrtnSQL = FK01.gcnnMain.ExecuteAdapter(rstrSQL, rdtsFK02List, "")
-                If rrtnSQL <> Com01Err.Nml Then
+                If rrtnSQL <> Com01Err.Ok Then
                     If rrtnSQL = Com01Err.Inv Then
                         rintRtn = 15
 

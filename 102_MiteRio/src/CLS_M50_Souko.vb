@@ -11,7 +11,7 @@ Public Class CLS_M50_Souko
 
     'パブリック変数
 
-    Public Database As DatabaseAccess
+    Public Database As Com01
 
     '倉庫データ設定用構造体
     Structure gtypSouko
@@ -34,14 +34,14 @@ Public Class CLS_M50_Souko
         Dim BusinessRemark As String
         Dim SalesStaffCode As String
         Dim SalesStaffRemark As String
-        Dim SOUKO_KBN As WarehouseDefs.genmSoukoKbn
-        Dim Usage As WarehouseDefs.genmSiyoKbn
+        Dim SOUKO_KBN As FKDef.genmSoukoKbn
+        Dim Usage As FKDef.genmSiyoKbn
         Dim RegisteredDate As String
         Dim UpdatedDate As String
         Dim INPMAN As String
         Dim CNTER As Integer
         'UPDATE時のみ指定。変更した項目のMasterDefs.defKousin.Updを設定してください
-        Dim KousinSiji As MasterDefs.defKousin
+        Dim KousinSiji As MstDef.defKousin
         Public Sub Initialize()
             Code = ""
             Name = ""
@@ -58,13 +58,13 @@ Public Class CLS_M50_Souko
             BusinessRemark = ""
             SalesStaffCode = ""
             SalesStaffRemark = ""
-            SOUKO_KBN = WarehouseDefs.genmSoukoKbn.Jisya
-            Usage = WarehouseDefs.genmSiyoKbn.SiyoOn
+            SOUKO_KBN = FKDef.genmSoukoKbn.Jisya
+            Usage = FKDef.genmSiyoKbn.SiyoOn
             RegisteredDate = ""
             UpdatedDate = ""
             INPMAN = ""
             CNTER = -1
-            KousinSiji = MasterDefs.defKousin.Skip
+            KousinSiji = MstDef.defKousin.Skip
         End Sub
     End Structure
 
@@ -97,7 +97,7 @@ Public Class CLS_M50_Souko
         Dim BusinessCodeFilter As String    '指定--
         Dim SalesStaffCodeFilter As String  '指定--
         Dim SoukoKbn As enmFindSoukoKbn '指定--
-        Dim UsageFilterValue As MasterDefs.defFindSiyoKbn '指定--
+        Dim UsageFilterValue As MstDef.defFindSiyoKbn '指定--
         Dim TrkDate1 As String         '範囲指定Like日時
         Dim TrkDate2 As String         '範囲指定Like日時
         Dim MntDate1 As String         '範囲指定Like日時
@@ -124,7 +124,7 @@ Public Class CLS_M50_Souko
             BusinessCodeFilter = ""
             SalesStaffCodeFilter = ""
             SoukoKbn = enmFindSoukoKbn.All
-            UsageFilterValue = MasterDefs.defFindSiyoKbn.All
+            UsageFilterValue = MstDef.defFindSiyoKbn.All
             TrkDate1 = ""
             TrkDate2 = ""
             MntDate1 = ""
@@ -145,7 +145,7 @@ Public Class CLS_M50_Souko
     '/ 返り値    : なし
     '/ 機能詳細  : 
     '/ 備考      : 
-    Public Sub New(ByRef PI_Com01 As DatabaseAccess) 'DatabaseAccessクラスのインスタンス
+    Public Sub New(ByRef PI_Com01 As Com01) 'DatabaseAccessクラスのインスタンス
         'メインDBコネクションを引き継ぐ
         If PI_Com01 Is Nothing Then
             ' A missing connection throws, unlike the other methods, which return codes.
@@ -177,7 +177,7 @@ Public Class CLS_M50_Souko
             ByRef PO_ErrMsg As String) As Integer
 
         Dim strSQL As String
-        Dim OutParam As DatabaseDefs.Com01Err
+        Dim OutParam As Com01Def.Com01Err
         Dim ds As DataSet = Nothing
         Dim r As DataRow
         Dim ClsWk As New gtypSouko
@@ -202,8 +202,8 @@ Public Class CLS_M50_Souko
                 GoTo INCH_END
             End If
             ' A query with no matching rows is reported as Inv rather than Ok.
-            If OutParam = DatabaseDefs.Com01Err.Inv Then
-                GetSouko = DatabaseDefs.Com01Err.Inv
+            If OutParam = Com01Def.Com01Err.Inv Then
+                GetSouko = Com01Def.Com01Err.Inv
                 ds.Dispose()
                 ds = Nothing
                 GoTo INCH_END
@@ -218,7 +218,7 @@ Public Class CLS_M50_Souko
             Next intI
             ds.Dispose()
             ds = Nothing
-            GetSouko = DatabaseDefs.Com01Err.Ok
+            GetSouko = Com01Def.Com01Err.Ok
             Exit Function
 
         Catch ex As System.Exception
@@ -295,7 +295,7 @@ INCH_END:
             ByRef PO_ErrMsg As String) As Integer
 
         Dim strSQL As String
-        Dim OutParam As DatabaseDefs.Com01Err
+        Dim OutParam As Com01Def.Com01Err
 
         GetSouko = -255
         Try
@@ -313,11 +313,11 @@ INCH_END:
                 PO_ErrMsg = "倉庫マスタの読み込みに失敗しました。"
                 GoTo INCH_END
             End If
-            If OutParam = DatabaseDefs.Com01Err.Inv Then
-                GetSouko = DatabaseDefs.Com01Err.Inv
+            If OutParam = Com01Def.Com01Err.Inv Then
+                GetSouko = Com01Def.Com01Err.Inv
                 GoTo INCH_END
             End If
-            GetSouko = DatabaseDefs.Com01Err.Ok
+            GetSouko = Com01Def.Com01Err.Ok
             Exit Function
 
         Catch ex As System.Exception
@@ -418,7 +418,7 @@ INCH_END:
                 ' The enum goes in as its number, so Own produces SO.SOUKO_KBN = '1'.
                 strSQL = strSQL & " SO.SOUKO_KBN = '" & .SoukoKbn & "' AND "
             End If
-            If .UsageFilterValue <> MasterDefs.defFindSiyoKbn.All Then
+            If .UsageFilterValue <> MstDef.defFindSiyoKbn.All Then
                 strSQL = strSQL & " SO.SIYO_KBN = " & .UsageFilterValue & " AND "
             End If
             If .TrkDate1 <> "" Then
@@ -463,16 +463,16 @@ INCH_END:
     '/ 機能      : 指定されたコードの倉庫データを読み込む
     '/ 返り値    : Integer 0:正常終了, 0以外:エラー
     '/ 機能詳細  : コードに合致する倉庫データが存在しない場合は
-    '/             返り値 DatabaseDefs.Com01Err.Inv を返し PO_Data はクリアされる
+    '/             返り値 Com01Def.Com01Err.Inv を返し PO_Data はクリアされる
     '/ 備考      : 
     Public Function GetOneSouko(
             ByVal PI_Cd As String,
             ByRef PO_Data As gtypSouko,
             ByRef PO_ErrMsg As String,
-            Optional ByRef PI_SiyoKbn As MasterDefs.defFindSiyoKbn = MasterDefs.defFindSiyoKbn.All) As Integer
+            Optional ByRef PI_SiyoKbn As MstDef.defFindSiyoKbn = MstDef.defFindSiyoKbn.All) As Integer
 
         Dim strSQL As String
-        Dim OutParam As DatabaseDefs.Com01Err
+        Dim OutParam As Com01Def.Com01Err
         Dim ds As DataSet = Nothing
 
         GetOneSouko = -255
@@ -500,8 +500,8 @@ INCH_END:
                 PO_ErrMsg = "倉庫マスタの読み込みに失敗しました。"
                 GoTo INCH_END
             End If
-            If OutParam = DatabaseDefs.Com01Err.Inv Then
-                GetOneSouko = DatabaseDefs.Com01Err.Inv
+            If OutParam = Com01Def.Com01Err.Inv Then
+                GetOneSouko = Com01Def.Com01Err.Inv
                 ds.Dispose()
                 ds = Nothing
                 GoTo INCH_END
@@ -510,7 +510,7 @@ INCH_END:
             SetToStruct(ds.Tables(0).Rows(0), PO_Data)
             ds.Dispose()
             ds = Nothing
-            GetOneSouko = DatabaseDefs.Com01Err.Ok
+            GetOneSouko = Com01Def.Com01Err.Ok
             Exit Function
 
         Catch ex As System.Exception
@@ -541,7 +541,7 @@ INCH_END:
             ByRef PI_CanCommit As Boolean,
             ByRef PO_ErrMsg As String) As Integer
         Dim blnBegan As Boolean = False
-        Dim OutParam As DatabaseDefs.Com01Err
+        Dim OutParam As Com01Def.Com01Err
         Dim strSQL As String
         FncInsert = -255
         Try
@@ -550,7 +550,7 @@ INCH_END:
             ' neither commits nor rolls back, and the caller must end the transaction.
             If PI_CanCommit = True Then
                 OutParam = Database.BeginTrans()
-                If OutParam <> DatabaseDefs.Com01Err.Ok Then
+                If OutParam <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     GoTo INCH_END
                 End If
@@ -616,21 +616,21 @@ INCH_END:
             OutParam = Database.RunSql(strSQL, 0)
 
             '主キー重複エラー
-            If OutParam = DatabaseDefs.Com01Err.PrKeyErr Then
+            If OutParam = Com01Def.Com01Err.PrKeyErr Then
                 PO_ErrMsg = "他の端末または他の処理で同じ主キーをもつデータが登録されたため登録できませんでした。"
                 PO_ErrMsg &= "(倉庫マスタ　倉庫コード[" & PI_AddStruct.Code & "])"
                 FncInsert = -100
                 GoTo INCH_END
             End If
             '排他ロックエラー
-            If OutParam = DatabaseDefs.Com01Err.LockErr Then
+            If OutParam = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他の端末または他の処理で処理中のため、追加処理ができませんでした。"
                 PO_ErrMsg &= "(倉庫マスタ　倉庫コード[" & PI_AddStruct.Code & "])"
                 FncInsert = -115
                 GoTo INCH_END
             End If
             '失敗
-            If OutParam <> DatabaseDefs.Com01Err.Ok Then
+            If OutParam <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "倉庫マスタの追加に失敗しました。"
                 PO_ErrMsg &= "(倉庫マスタ　倉庫コード[" & PI_AddStruct.Code & "])"
                 GoTo INCH_END
@@ -674,7 +674,7 @@ INCH_END:
             ByRef PO_ErrMsg As String) As Integer
 
         Dim blnBegan As Boolean = False
-        Dim OutParam As DatabaseDefs.Com01Err
+        Dim OutParam As Com01Def.Com01Err
         Dim strSQL As String
         Dim intReckCounter As Integer
         Dim intLockStatus As Integer
@@ -685,7 +685,7 @@ INCH_END:
             PO_ErrMsg = ""
             If PI_CanCommit = True Then
                 OutParam = Database.BeginTrans()
-                If OutParam <> DatabaseDefs.Com01Err.Ok Then
+                If OutParam <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     GoTo INCH_END
                 End If
@@ -731,13 +731,13 @@ INCH_END:
 
             OutParam = Database.RunSql(strSQL, intReckCounter)
             '排他ロックエラー
-            If OutParam = DatabaseDefs.Com01Err.LockErr Then
+            If OutParam = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他の端末または他の処理で処理中のため、更新処理ができませんでした。"
                 PO_ErrMsg &= "(倉庫マスタ　倉庫コード[" & PI_UpdStruct.Code & "])"
                 FncUpdate = -115
                 GoTo INCH_END
                 '失敗
-            ElseIf OutParam <> DatabaseDefs.Com01Err.Ok Then
+            ElseIf OutParam <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "倉庫マスタの更新に失敗しました。"
                 PO_ErrMsg &= "(倉庫マスタ　倉庫コード[" & PI_UpdStruct.Code & "])"
                 GoTo INCH_END
@@ -783,7 +783,7 @@ INCH_END:
          ByRef PO_ErrMsg As String) As Integer
 
         Dim blnBegan As Boolean = False
-        Dim OutParam As DatabaseDefs.Com01Err
+        Dim OutParam As Com01Def.Com01Err
         Dim strSQL As String
         Dim intLockStatus As Integer
 
@@ -801,7 +801,7 @@ INCH_END:
             End If
             If PI_CanCommit = True Then
                 OutParam = Database.BeginTrans()
-                If OutParam <> DatabaseDefs.Com01Err.Ok Then
+                If OutParam <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     GoTo INCH_END
                 End If
@@ -823,13 +823,13 @@ INCH_END:
             ' row exists.
             OutParam = Database.RunSql(strSQL, 0)
             '排他ロックエラー
-            If OutParam = DatabaseDefs.Com01Err.LockErr Then
+            If OutParam = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他の端末または他の処理で処理中のため、更新処理ができませんでした。"
                 PO_ErrMsg &= "(倉庫マスタ　倉庫コード[" & PI_Cd & "])"
                 FncDelete = -115
                 GoTo INCH_END
                 '失敗
-            ElseIf OutParam <> DatabaseDefs.Com01Err.Ok Then
+            ElseIf OutParam <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "倉庫マスタの更新に失敗しました。"
                 PO_ErrMsg &= "(倉庫マスタ　倉庫コード[" & PI_Cd & "])"
                 GoTo INCH_END
@@ -876,7 +876,7 @@ INCH_END:
             Optional PI_OldCnter As Integer = -1) As Integer
         Dim strSQL As String
         Dim ds As DataSet = Nothing
-        Dim OutParam As DatabaseDefs.Com01Err
+        Dim OutParam As Com01Def.Com01Err
 
         FncLockMyRec = -255
         Try
@@ -893,13 +893,13 @@ INCH_END:
             OutParam = Database.ExecuteAdapter(strSQL, ds, "")
 
             '排他ロックエラー
-            If OutParam = DatabaseDefs.Com01Err.LockErr Then
+            If OutParam = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他の端末または他の処理で処理中のため更新できません。"
                 PO_ErrMsg &= "(倉庫マスタ　倉庫コード[" & PI_Cd & "])"
                 GoTo INCH_END
             End If
             Select Case OutParam
-                Case DatabaseDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     'ロックできた
                     '指定されているカウンタと異なる場合はほかで更新されている
                     '※PI_OldCnter = -1 の場合はカウンタのチェックはしない
@@ -910,7 +910,7 @@ INCH_END:
                         FncLockMyRec = -100
                         GoTo INCH_END
                     End If
-                Case DatabaseDefs.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     '削除されている
                     PO_ErrMsg = "他の端末または他の処理により削除されています。"
                     PO_ErrMsg &= "(倉庫マスタ　倉庫コード[" & PI_Cd & "])"
@@ -961,7 +961,7 @@ INCH_END:
         Dim strTblNm As String
         Dim strCd As String
         Dim strUseNm As String
-        Dim OutParam As DatabaseDefs.Com01Err
+        Dim OutParam As Com01Def.Com01Err
         Dim ds As DataSet = Nothing
 
         FncDeleteCheck = -255
@@ -1049,12 +1049,12 @@ INCH_END:
                 ds = New DataSet
                 OutParam = Database.ExecuteAdapter(strSQL, ds, "")
                 '存在
-                If OutParam = DatabaseDefs.Com01Err.Ok Then
+                If OutParam = Com01Def.Com01Err.Ok Then
                     ' An in-use warehouse leaves the result at -255. Only PO_ErrMsg tells it apart
                     ' from a failed query.
                     PO_ErrMsg = "この倉庫は使用されているため削除できません。(" & strUseNm & "　倉庫コード[" & PI_DelCd & "])"
                     GoTo INCH_END
-                ElseIf OutParam <> DatabaseDefs.Com01Err.Inv Then
+                ElseIf OutParam <> Com01Def.Com01Err.Inv Then
                     PO_ErrMsg = "使用チェックに失敗しました(" & strUseNm & "　倉庫コード[" & PI_DelCd & "])"
                     GoTo INCH_END
                 End If
@@ -1085,7 +1085,7 @@ INCH_END:
         Dim strCd As String
         Dim strSQL As String
         Dim ds As DataSet = Nothing
-        Dim OutParam As DatabaseDefs.Com01Err
+        Dim OutParam As Com01Def.Com01Err
         Dim intCnt As Integer
 
         FncDeleteOtherMst = -255
@@ -1127,7 +1127,7 @@ INCH_END:
                 ds = New DataSet
                 OutParam = Database.ExecuteAdapter(strSQL, ds, "")
                 'データがある場合
-                If OutParam = DatabaseDefs.Com01Err.Ok Then
+                If OutParam = Com01Def.Com01Err.Ok Then
                     strSQL = ""
                     strSQL = "DELETE FROM " & strTbl & " WHERE "
                     strSQL = strSQL & " " & strCd & " = '" & EscapeSql(PI_DelCd) & "' AND "
@@ -1138,7 +1138,7 @@ INCH_END:
                         PO_ErrMsg = strTblNm & "からの削除に失敗しました(倉庫コード[" & PI_DelCd & "])"
                         GoTo INCH_END
                     End If
-                ElseIf OutParam <> DatabaseDefs.Com01Err.Inv Then
+                ElseIf OutParam <> Com01Def.Com01Err.Inv Then
                     PO_ErrMsg = strTblNm & "からの削除に失敗しました(倉庫コード[" & PI_DelCd & "])"
                     GoTo INCH_END
                 End If

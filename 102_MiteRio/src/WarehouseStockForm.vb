@@ -2603,7 +2603,7 @@ ExitRoutine:
     Private Function GetHinCd(ByRef PO_ErrMsg As String) As Integer
         '------------------------------------------------------------
         Dim M_Ret As Integer = -255
-        Dim M_Com01ERR As DatabaseDefs.Com01Err
+        Dim M_Com01ERR As Com01Def.Com01Err
         Dim M_Sql As String
         Dim M_ADOWriteDS As DataSet = Nothing
         '------------------------------------------------------------
@@ -2620,13 +2620,13 @@ ExitRoutine:
             ' Com01Err.Inv returns 15 with no message. Any other failure sets a message, which the
             ' constructor shows before setting DialogResult to Abort.
             Select Case M_Com01ERR
-                Case DatabaseDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     ' The suggestion list is rebuilt from scratch on each call.
                     txtItiranHinCd.AutoCompleteCustomSource.Clear()
                     For iData As Integer = 0 To M_ADOWriteDS.Tables(0).Rows.Count - 1
                         txtItiranHinCd.AutoCompleteCustomSource.Add(CStr(M_ADOWriteDS.Tables(0).Rows(iData).Item("HIN_CD")).ToString)
                     Next iData
-                Case DatabaseDefs.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     M_Ret = 15
                     Exit Try
                 Case Else

@@ -11,7 +11,9 @@ using Microsoft.VisualBasic.CompilerServices;
 
 namespace MiteRio
 {
+#if false // repeat: the attribute stands on frmSysMenu.cs
 	[DesignerGenerated()]
+#endif
 	public partial class frmSysMenu : System.Windows.Forms.Form
 	{
 		public frmSysMenu()
@@ -24,6 +26,54 @@ namespace MiteRio
 			this.m_fbHikiNyuOpPgID = new System.Collections.Generic.List<string>(new string[] { "D73", "C21", "F52" });
 			this.m_fbWebReportOpPgID = new System.Collections.Generic.List<string>(new string[] { "F92", "F93" });
 			InitializeComponent();
+			// Join the handlers that InitializeComponent and the properties of .5/.6 leave unjoined.
+			// Program buttons, report links and report menu items start the program in their Tag.
+			foreach (Control c in new Control[] {
+				Button1, Button2, Button3, Button4, Button5, Button6, Button7, Button8, Button9, Button10,
+				Button11, Button12, Button13, Button14, Button15, Button16, Button17, Button18, Button19,
+				Button21, Button22, Button23, Button24, Button25, Button26, Button27, Button28, Button29, Button30,
+				Button31, Button32, Button33, Button34, Button35, Button36, Button37, Button38, Button39, Button40,
+				Button41, Button42, Button43, Button44, Button45, Button46, Button47,
+				Button49, Button50, Button51, Button52, Button53, Button54, Button55, Button56, Button57, Button58,
+				Button59, Button60, Button61, Button62, Button63, Button64,
+				Button69, Button70, Button71, Button72, Button73, Button74, Button75, Button76, Button77, Button78,
+				Button79, Button80, Button81, Button82, Button83, Button84, Button85, Button86, Button87, Button88,
+				Button89, Button90, Button91 }) {
+				c.Click += btnSyori_Click;
+			}
+			foreach (LinkLabel l in new LinkLabel[] { lblUriDoc_9, lblUriDoc_19, lblUriDoc_20, lblUriDoc_21, lblZaiDoc_1, lblZaiDoc_2, lblZaiDoc_6 }) {
+				l.Click += btnSyori_Click;
+				l.MouseMove += LabelMouseMove;
+				l.MouseLeave += LabelMouseLeave;
+			}
+			foreach (ToolStripMenuItem m in new ToolStripMenuItem[] {
+				ToolStrip_LU03, ToolStrip_LU06, ToolStrip_LU01, ToolStrip_LU02, ToolStrip_LU30, ToolStrip_LU31, ToolStrip_LU11,
+				ToolStrip_LU14, ToolStrip_LU20, ToolStrip_LU21, ToolStrip_LU19, ToolStrip_LU07, ToolStrip_LU08, ToolStrip_LU61,
+				ToolStrip_LU44, ToolStrip_LU43, ToolStrip_LU52, ToolStrip_LU51, ToolStrip_LU41, ToolStrip_LU22, ToolStrip_LU42,
+				ToolStrip_LS01, ToolStrip_LS03, ToolStrip_LS04, ToolStrip_LS11, ToolStrip_LS30, ToolStrip_LS31, ToolStrip_LS33,
+				ToolStrip_LS34, ToolStrip_LZ01, ToolStrip_LZ63, ToolStrip_LZ11, ToolStrip_LZ12, ToolStrip_LZ21, ToolStrip_LZ31,
+				ToolStrip_LZ14 }) {
+				m.Click += btnSyori_Click;
+			}
+			// The three report buttons open and close the report panel.
+			btnUriDoc.Click += btnUriDoc_Click;
+			btnSirDoc.Click += btnUriDoc_Click;
+			btnZaiDoc.Click += btnUriDoc_Click;
+			// The left-hand menu buttons select the tab of their Tag.
+			foreach (Button b in new Button[] { btnMenuUri, btnMenuSir, btnMenuZai, btnMenuKai, btnMenuMst, btnMenuRireki, btnMenuSys }) {
+				b.Click += btnMenuUri_Click;
+			}
+			btnEnd.Click += btnEnd_Click;
+			menuItemKaisya.Click += menuItemKaisya_Click;
+			menuItemInsKaisya.Click += menuItemInsKaisya_Click;
+			menuItemDelKaisya.Click += menuItemDelKaisya_Click;
+			menuItemTanmatu.Click += menuItemTanmatu_Click;
+			menuItemAutoUpdate.Click += menuItemAutoUpdate_Click;
+			ToolStripMenuItem_GyomuManual.Click += ToolStripMenuItem_GyomuManual_Click;
+			ToolStripMenuItem_SousaManual.Click += ToolStripMenuItem_SousaManual_Click;
+			bgWorker.DoWork += bgWorker_DoWork;
+			bgWorker.ProgressChanged += bgWorker_ProgressChanged;
+			bgWorker.RunWorkerCompleted += bgWorker_RunWorkerCompleted;
 			// Read the designer widths here, before Load collapses both panels to zero; the
 			// toggles later restore these stored widths.
 			this.C_npnlDocWidth = this.pnlDoc.Width;
@@ -328,7 +378,7 @@ namespace MiteRio
 						}
 
 						//未払オプションがない場合、表示させない
-						if (FK01.gunyMIHARAI_OPTION == FKDef.genmMihaOption.Nasi && m_mihaPgID.Contains(strPGID)) {
+						if (FK01.gunyMIHARAI_OPTION == FKDef.genmMiharaiOption.Nasi && m_mihaPgID.Contains(strPGID)) {
 							strPGID = "99999999";
 						}
 						//自振入出金同時処理がない場合、表示させない

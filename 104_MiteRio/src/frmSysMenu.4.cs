@@ -27,7 +27,9 @@ namespace MiteRio
         }
 
         //Windows フォーム デザイナーで必要です。
+#if false // repeat: components stands in frmSysMenu.cs
         private System.ComponentModel.IContainer components;
+#endif
         /// <summary>
         /// The status strip docks at the bottom and holds only the terminal label.
         /// </summary>
@@ -56,12 +58,16 @@ namespace MiteRio
         public System.Windows.Forms.ToolStripMenuItem menuItemKaisya;
         public System.Windows.Forms.ToolStripMenuItem menuItemInsKaisya;
         public System.Windows.Forms.ToolStripMenuItem menuItemDelKaisya;
+#if false // repeat: the property in frmSysMenu.5.cs/.6.cs stands (it joins the handlers)
         public System.Windows.Forms.ToolStripMenuItem menuItemDelDenData;
+#endif
         public System.Windows.Forms.ToolStripMenuItem その他SToolStripMenuItem;
         public System.Windows.Forms.ToolStripMenuItem menuItemAutoUpdate;
         public System.Windows.Forms.ToolStripMenuItem menuItemTanmatu;
+#if false // repeat: the property in frmSysMenu.5.cs/.6.cs stands (it joins the handlers)
         public System.Windows.Forms.ToolStripMenuItem menuItemOpelog;
         public System.Windows.Forms.ToolStripMenuItem menuItemLicense;
+#endif
         /// <summary>
         /// A single-space caption with no drop-down, used as a gap between menuMain entries;
         /// ToolStripMenuItem2 and ToolStripMenuItem3 do the same.
@@ -86,9 +92,11 @@ namespace MiteRio
         public System.Windows.Forms.ToolStripMenuItem ToolStrip_LU20;
         public System.Windows.Forms.ToolStripMenuItem ToolStrip_LU21;
         public System.Windows.Forms.ToolStripMenuItem ToolStrip_LU19;
+#if false // repeat: the property in frmSysMenu.5.cs/.6.cs stands (it joins the handlers)
         public System.Windows.Forms.ToolStripSeparator ToolStripSeparator5;
         public System.Windows.Forms.ToolStripMenuItem ToolStrip_LU54;
         public System.Windows.Forms.ToolStripSeparator ToolStripSeparator6;
+#endif
         public System.Windows.Forms.ToolStripMenuItem ToolStrip_LU07;
         public System.Windows.Forms.ToolStripMenuItem ToolStrip_LU08;
         public System.Windows.Forms.ToolStripMenuItem ToolStrip_LU61;
@@ -107,28 +115,36 @@ namespace MiteRio
         public System.Windows.Forms.ToolStripSeparator ToolStripSeparator2;
         public System.Windows.Forms.ToolStripMenuItem ToolStrip_LS30;
         public System.Windows.Forms.ToolStripMenuItem ToolStrip_LS31;
+#if false // repeat: the property in frmSysMenu.5.cs/.6.cs stands (it joins the handlers)
         public System.Windows.Forms.ToolStripMenuItem ToolStrip_LS20;
         public System.Windows.Forms.ToolStripMenuItem ToolStrip_LS21;
         public System.Windows.Forms.ToolStripSeparator ToolStripSeparator4;
+#endif
         public System.Windows.Forms.ToolStripMenuItem ToolStrip_LS33;
         public System.Windows.Forms.ToolStripMenuItem ToolStrip_LS34;
         /// <summary>
         /// F51 sits in the purchase report menu but is not an LS code; LinkLabel1 on the purchase
         /// report page uses the same Tag.
         /// </summary>
+#if false // repeat: the property in frmSysMenu.5.cs/.6.cs stands (it joins the handlers)
         public System.Windows.Forms.ToolStripMenuItem ToolStrip_F51;
+#endif
         public System.Windows.Forms.ToolStripMenuItem 在庫管理帳票ToolStripMenuItem;
         public System.Windows.Forms.ToolStripMenuItem ToolStrip_LZ01;
+#if false // repeat: the property in frmSysMenu.5.cs/.6.cs stands (it joins the handlers)
         public System.Windows.Forms.ToolStripMenuItem ToolStrip_LZ63;
         public System.Windows.Forms.ToolStripMenuItem ToolStrip_LZ61;
         public System.Windows.Forms.ToolStripMenuItem ToolStrip_LZ65;
+#endif
         public System.Windows.Forms.ToolStripSeparator ToolStripSeparator3;
         public System.Windows.Forms.ToolStripMenuItem ToolStrip_LZ11;
         public System.Windows.Forms.ToolStripMenuItem ToolStrip_LZ12;
         public System.Windows.Forms.ToolStripMenuItem ToolStrip_LZ21;
         public System.Windows.Forms.ToolStripMenuItem ToolStrip_LZ31;
         public System.Windows.Forms.ToolStripMenuItem ToolStrip_LZ14;
+#if false // repeat: the property in frmSysMenu.5.cs/.6.cs stands (it joins the handlers)
         public System.Windows.Forms.ToolStripMenuItem ToolStrip_LZ15;
+#endif
         /// <summary>
         /// menuMain is set as the form's MainMenuStrip and holds, in order, company, other, a
         /// spacer, reports, a spacer, manuals, a spacer and options.
@@ -139,6 +155,7 @@ namespace MiteRio
         public System.Windows.Forms.ToolStripMenuItem ToolStripMenuItem_GyomuManual;
         public System.Windows.Forms.ToolStripMenuItem ToolStripMenuItem_SousaManual;
         public System.Windows.Forms.ToolStripMenuItem ToolStripMenuItem_LornefenSupport;
+#if false // repeat: the property in frmSysMenu.5.cs/.6.cs stands (it joins the handlers)
         public System.Windows.Forms.ToolStripMenuItem ToolStripMenuItem_FAQ;
         public System.Windows.Forms.ToolStripMenuItem ToolStripMenuItem3;
         public System.Windows.Forms.ToolStripMenuItem オプションToolStripMenuItem;
@@ -149,6 +166,7 @@ namespace MiteRio
         /// </summary>
         public System.Windows.Forms.ToolStripMenuItem ToolStrip_F92;
         public System.Windows.Forms.ToolStripMenuItem ToolStrip_F93;
+#endif
         /// <summary>
         /// The form adds pnlInfo, pnlDoc and Panel1 in that order, all docked left. Because the
         /// last one added docks first, Panel1 lands at x 0, pnlDoc at 692 and pnlInfo at 941.
@@ -168,11 +186,14 @@ namespace MiteRio
         /// </summary>
         public System.Windows.Forms.TabControl TabTyouhyou;
         public System.Windows.Forms.TabPage TabPageTyohyoUri;
+#if false // repeat: the property in frmSysMenu.5.cs/.6.cs stands (it joins the handlers)
         public System.Windows.Forms.LinkLabel lblUriDoc_22;
+#endif
         public System.Windows.Forms.LinkLabel lblUriDoc_21;
         public System.Windows.Forms.LinkLabel lblUriDoc_9;
         public System.Windows.Forms.LinkLabel lblUriDoc_20;
         public System.Windows.Forms.LinkLabel lblUriDoc_19;
+#if false // repeat: the property in frmSysMenu.5.cs/.6.cs stands (it joins the handlers)
         public System.Windows.Forms.LinkLabel lblUriDoc_18;
         public System.Windows.Forms.LinkLabel lblUriDoc_17;
         public System.Windows.Forms.LinkLabel lblUriDoc_16;
@@ -214,10 +235,13 @@ namespace MiteRio
         public System.Windows.Forms.LinkLabel lblZaiDoc_9;
         public System.Windows.Forms.LinkLabel lblZaiDoc_8;
         public System.Windows.Forms.LinkLabel lblZaiDoc_7;
+#endif
         public System.Windows.Forms.LinkLabel lblZaiDoc_6;
+#if false // repeat: the property in frmSysMenu.5.cs/.6.cs stands (it joins the handlers)
         public System.Windows.Forms.LinkLabel lblZaiDoc_5;
         public System.Windows.Forms.LinkLabel lblZaiDoc_4;
         public System.Windows.Forms.LinkLabel lblZaiDoc_3;
+#endif
         public System.Windows.Forms.LinkLabel lblZaiDoc_2;
         public System.Windows.Forms.LinkLabel lblZaiDoc_1;
         public System.Windows.Forms.TabPage TabPageTyohyoNone;
@@ -245,11 +269,15 @@ namespace MiteRio
         public System.Windows.Forms.Button Button16;
         public System.Windows.Forms.Button Button17;
         public System.Windows.Forms.Button Button7;
+#if false // repeat: the property in frmSysMenu.5.cs/.6.cs stands (it joins the handlers)
         public System.Windows.Forms.Button Button67;
+#endif
         public System.Windows.Forms.Button Button9;
         public System.Windows.Forms.Button Button18;
         public System.Windows.Forms.TabPage TabPageSir;
+#if false // repeat: the property in frmSysMenu.5.cs/.6.cs stands (it joins the handlers)
         public System.Windows.Forms.Button Button48;
+#endif
         public System.Windows.Forms.Button btnSirDoc;
         public System.Windows.Forms.Button Button1;
         public System.Windows.Forms.Button Button19;
@@ -257,10 +285,12 @@ namespace MiteRio
         public System.Windows.Forms.Button Button4;
         public System.Windows.Forms.Button Button5;
         public System.Windows.Forms.TabPage TabPageZai;
+#if false // repeat: the property in frmSysMenu.5.cs/.6.cs stands (it joins the handlers)
         public System.Windows.Forms.Button Button93;
         public System.Windows.Forms.Button Button92;
         public System.Windows.Forms.Button Button66;
         public System.Windows.Forms.Button Button65;
+#endif
         public System.Windows.Forms.Button Button23;
         public System.Windows.Forms.Button btnZaiDoc;
         public System.Windows.Forms.Button Button13;
@@ -278,7 +308,9 @@ namespace MiteRio
         public System.Windows.Forms.TabPage TabPageMst;
         public System.Windows.Forms.Button Button44;
         public System.Windows.Forms.Button Button43;
+#if false // repeat: the property in frmSysMenu.5.cs/.6.cs stands (it joins the handlers)
         public System.Windows.Forms.Button Button20;
+#endif
         public System.Windows.Forms.Button Button22;
         public System.Windows.Forms.Button Button45;
         public System.Windows.Forms.Button Button46;
@@ -325,13 +357,17 @@ namespace MiteRio
         public System.Windows.Forms.Button Button76;
         public System.Windows.Forms.Button Button77;
         public System.Windows.Forms.TabPage TabPageRireki;
+#if false // repeat: the property in frmSysMenu.5.cs/.6.cs stands (it joins the handlers)
         public System.Windows.Forms.Button Button94;
+#endif
         public System.Windows.Forms.Button Button2;
         public System.Windows.Forms.Button Button78;
         public System.Windows.Forms.Button Button79;
         public System.Windows.Forms.Button Button80;
         public System.Windows.Forms.Button Button81;
+#if false // repeat: the property in frmSysMenu.5.cs/.6.cs stands (it joins the handlers)
         public System.Windows.Forms.Button Button68;
+#endif
         public System.Windows.Forms.Button Button82;
         public System.Windows.Forms.Button Button83;
         public System.Windows.Forms.Button Button84;
@@ -363,7 +399,9 @@ namespace MiteRio
         public System.Windows.Forms.Button btnMenuSys;
         public System.Windows.Forms.Panel pnlTitle;
         public System.Windows.Forms.Panel Panel2;
+#if false // repeat: the property in frmSysMenu.5.cs/.6.cs stands (it joins the handlers)
         public System.Windows.Forms.Label lblSelfUserID;
+#endif
         /// <summary>
         /// Both labels sit in Panel2. This label spans x 414 to 683, so it covers the spot where
         /// lblSelfUserID starts at x 544.

@@ -10,6 +10,7 @@ namespace MiteRio
 {
 	public partial class frmSysMenu : Form
 	{
+#if false // repeat: these backing fields stand in frmSysMenu.cs
 		/// <summary>
 		/// Each field is reached only through the property of the name given in the attribute.
 		/// Assigning the field directly would skip the event wiring in that property's setter.
@@ -90,6 +91,7 @@ namespace MiteRio
 		private ToolStripSeparator _ToolStripSeparator6;
 		[AccessedThroughProperty("lblUriDoc_22")]
 		private LinkLabel _lblUriDoc_22;
+#endif
 
 		internal virtual ToolStripMenuItem ToolStrip_LZ63
 		{
