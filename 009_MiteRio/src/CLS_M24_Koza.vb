@@ -4,6 +4,11 @@ Public Class CLS_M24_Koza
     Private Const C_CLASS_NAME As String = "CLS_M24_Koza"
 #End Region
 
+    ' The type of the message variables (MsgC) that GetKoza and FncInsert declare. The code uses
+    ' no member of it, so it holds none.
+    Private Class MessageClass
+    End Class
+
 #Region " クラス内共通変数 "
     '初期化処理時に設定されるべきもの
 
@@ -217,7 +222,7 @@ Public Class CLS_M24_Koza
             dssM24_Koza.Dispose()
             dssM24_Koza = Nothing
 
-            GetKoza = retOK
+            GetKoza = Com01Def.C_OK
 
         Catch ex As Exception
             ' Frame 0 of a new StackTrace is this method, so the message names the class and
@@ -314,7 +319,7 @@ Public Class CLS_M24_Koza
                     Return 15
             End Select
 
-            GetKoza = retOK
+            GetKoza = Com01Def.C_OK
         Catch ex As Exception
             Dim trace1 As New StackTrace()
             Dim frame1 As StackFrame = trace1.GetFrame(0)
@@ -525,7 +530,7 @@ Public Class CLS_M24_Koza
             dssM24_Koza.Dispose()
             dssM24_Koza = Nothing
 
-            GetOneKoza = retOK
+            GetOneKoza = Com01Def.C_OK
 
         Catch ex As Exception
             Dim trace1 As New StackTrace()
@@ -672,7 +677,7 @@ Public Class CLS_M24_Koza
                 m_Com01.Commit()
                 blnTranStart = False
             End If
-            Return retOK
+            Return Com01Def.C_OK
 
         Catch ex As Exception
             Dim trace1 As New StackTrace()
@@ -686,7 +691,7 @@ Public Class CLS_M24_Koza
             ' Roll back only a transaction this call began. When PI_CanCommit is False, the caller
             ' owns the transaction and decides whether to commit or roll it back. A Return with an
             ' error code such as -100 or -115 also reaches this block with a non-retOK value.
-            If FncInsert <> retOK And _
+            If FncInsert <> Com01Def.C_OK And _
                PI_CanCommit = True And _
                blnTranStart = True Then
 
@@ -740,7 +745,7 @@ Public Class CLS_M24_Koza
             ' instead of silently overwritten. An early Return leaves FncUpdate non-retOK, so the
             ' Finally block rolls back a transaction this call started.
             Rtn = FncLockMyRec(PI_UpdStruct.CD, PO_ErrMsg, PI_UpdStruct.CNTER)
-            If Rtn <> retOK Then
+            If Rtn <> Com01Def.C_OK Then
                 Return Rtn
             End If
 
@@ -807,7 +812,7 @@ Public Class CLS_M24_Koza
                 m_Com01.Commit()
                 blnTranStart = False
             End If
-            Return retOK
+            Return Com01Def.C_OK
 
         Catch ex As Exception
             Dim trace1 As New StackTrace()
@@ -817,7 +822,7 @@ Public Class CLS_M24_Koza
              & frame1.GetMethod.ReflectedType.ToString & vbCrLf & frame1.GetMethod.Name
 
         Finally
-            If FncUpdate <> retOK And _
+            If FncUpdate <> Com01Def.C_OK And _
                PI_CanCommit = True And _
                blnTranStart = True Then
 
@@ -856,7 +861,7 @@ Public Class CLS_M24_Koza
             ' already has PO_ErrMsg set, so nothing is added here.
             IntWork = FncDeleteCheck(PI_Cd, PO_ErrMsg)
             Select Case IntWork
-                Case Is < retOK
+                Case Is < Com01Def.C_OK
                     'パラメータチェックエラー
                     Exit Try
                 Case 15
@@ -879,7 +884,7 @@ Public Class CLS_M24_Koza
 
             'レコードのロック
             IntWork = FncLockMyRec(PI_Cd, PO_ErrMsg, -1)
-            If IntWork <> retOK Then
+            If IntWork <> Com01Def.C_OK Then
                 Return IntWork
             End If
 
@@ -912,7 +917,7 @@ Public Class CLS_M24_Koza
                 m_Com01.Commit()
                 blnTranStart = False
             End If
-            Return retOK
+            Return Com01Def.C_OK
 
         Catch ex As Exception
             Dim trace1 As New StackTrace()
@@ -923,7 +928,7 @@ Public Class CLS_M24_Koza
 
 
         Finally
-            If FncDelete <> retOK And _
+            If FncDelete <> Com01Def.C_OK And _
                PI_CanCommit = True And _
                blnTranStart = True Then
 
@@ -1001,7 +1006,7 @@ Public Class CLS_M24_Koza
             dssM24_Koza.Dispose()
             dssM24_Koza = Nothing
 
-            Return retOK
+            Return Com01Def.C_OK
 
         Catch ex As Exception
             Dim trace1 As New StackTrace()
@@ -1084,7 +1089,7 @@ Public Class CLS_M24_Koza
 
             Next
 
-            Return retOK
+            Return Com01Def.C_OK
         Catch ex As Exception
             Dim trace1 As New StackTrace()
             Dim frame1 As StackFrame = trace1.GetFrame(0)
@@ -1142,7 +1147,7 @@ Public Class CLS_M24_Koza
                         'キー無し以外
                         GoTo SiyoKozaCheck
                     Else
-                        Return retOK
+                        Return Com01Def.C_OK
                     End If
 
                 ' No stored row means a new account, so control falls through to the duplicate
@@ -1189,7 +1194,7 @@ SiyoKozaCheck:  '同一弥生補助を使用ずみの 同一会社、他キー�
                                     & CType(dssM24_Koza.Tables(0).Rows(0).Item("KOZA_NM"), String)
                     Return -100
                 Case Com01Def.Com01Err.Inv
-                    Return retOK
+                    Return Com01Def.C_OK
                 Case Else
                     PO_ErrMsg = "弥生補助の重複データ取得に失敗しました"
                     Exit Try
@@ -1256,7 +1261,7 @@ SiyoKozaCheck:  '同一弥生補助を使用ずみの 同一会社、他キー�
                         'キー無し以外
                         GoTo SiyoKozaCheck
                     Else
-                        Return retOK
+                        Return Com01Def.C_OK
                     End If
 
                 Case Com01Def.Com01Err.Inv
@@ -1293,7 +1298,7 @@ SiyoKozaCheck:  '同一奉行補助を使用ずみの 同一会社、他キー�
                                     & CType(dssM24_Koza.Tables(0).Rows(0).Item("KOZA_NM"), String)
                     Return -100
                 Case Com01Def.Com01Err.Inv
-                    Return retOK
+                    Return Com01Def.C_OK
                 Case Else
                     PO_ErrMsg = "奉行補助の重複データ取得に失敗しました"
                     Exit Try
@@ -1360,7 +1365,7 @@ SiyoKozaCheck:  '同一奉行補助を使用ずみの 同一会社、他キー�
                         'キー無し以外
                         GoTo SiyoKozaCheck
                     Else
-                        Return retOK
+                        Return Com01Def.C_OK
                     End If
 
                 Case Com01Def.Com01Err.Inv
@@ -1397,7 +1402,7 @@ SiyoKozaCheck:  '同一大臣補助を使用ずみの 同一会社、他キー�
                                     & CType(dssM24_Koza.Tables(0).Rows(0).Item("KOZA_NM"), String)
                     Return -100
                 Case Com01Def.Com01Err.Inv
-                    Return retOK
+                    Return Com01Def.C_OK
                 Case Else
                     PO_ErrMsg = "大臣補助の重複データ取得に失敗しました"
                     Exit Try

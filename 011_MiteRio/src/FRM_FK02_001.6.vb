@@ -155,7 +155,6 @@ Partial Public Class FRM_FK02_001
     ''' <param name="PI_Bassui">検索欄の文字列を空白で区切った配列</param>
     '''
     '''-------------------------------------------------------------------------
-#If False Then ' a repeat of SearchKoza in 097_MiteRio/src/FRM_FK02_001.5.vb, which is built
     Private Sub SearchKoza(ByRef PI_Bassui() As String)
 
         Dim QueryWordIt As String               '口座を前方一致で検索する為の文字列
@@ -245,7 +244,6 @@ Partial Public Class FRM_FK02_001
         End Try
 
     End Sub
-#End If
 #End Region
 
 #Region " 検索処理"

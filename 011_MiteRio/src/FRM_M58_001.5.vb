@@ -28,7 +28,7 @@ Partial Public Class FRM_M58_001
 
         Dim gtyp_extratnk As New CLS_M58_ExtraTnk.gtypExtraTnk
 
-        Dim lngRet As Integer = cERR_EXCEPTION
+        Dim lngRet As Integer = Com01Def.FUNCTION_UNDEF_ERR_CODE
 
         Try
 
@@ -124,7 +124,7 @@ Partial Public Class FRM_M58_001
                 Exit Try
             End If
 
-            lngRet = FK01.cERR_NONE
+            lngRet = Com01Def.C_OK
 
         Catch ex As Exception
             ' Frame 0 is this method, so the message names the method that caught the exception,
@@ -155,7 +155,7 @@ Partial Public Class FRM_M58_001
         Dim lngRowIdx As Integer
         Dim lngRtn As Integer
 
-        Dim lngRet As Integer = cERR_EXCEPTION
+        Dim lngRet As Integer = Com01Def.FUNCTION_UNDEF_ERR_CODE
         Dim blnTransStart As Boolean
         Dim gexExt As CLS_M58_ExtraTnk.gtypExtraTnk
         Dim workExtraTnk As New List(Of CLS_M58_ExtraTnk.gtypExtraTnk)
@@ -166,7 +166,7 @@ Partial Public Class FRM_M58_001
             PO_ErrMsg = ""
 
             '///トランザクションの開始
-            If MDL_M58_Main.m_clsExtraTnk.m_Com01.BeginTrans() <> FK01.cERR_NONE Then
+            If MDL_M58_Main.m_clsExtraTnk.m_Com01.BeginTrans() <> Com01Def.C_OK Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Try
             End If
@@ -180,11 +180,11 @@ Partial Public Class FRM_M58_001
                     Case 0
                         'スプレッド入力値検証
                         If PI_WriteData_1 Is Nothing Then
-                            lngRet = cERR_NONE
+                            lngRet = Com01Def.C_OK
                             Continue For
                         Else
                             If PI_WriteData_1.Count = 0 Then
-                                lngRet = cERR_NONE
+                                lngRet = Com01Def.C_OK
                                 Continue For
                             End If
                         End If
@@ -194,11 +194,11 @@ Partial Public Class FRM_M58_001
                     Case 1
                         'スプレッド入力値検証
                         If PI_WriteData_2 Is Nothing Then
-                            lngRet = cERR_NONE
+                            lngRet = Com01Def.C_OK
                             Continue For
                         Else
                             If PI_WriteData_2.Count = 0 Then
-                                lngRet = cERR_NONE
+                                lngRet = Com01Def.C_OK
                                 Continue For
                             End If
                         End If
@@ -207,11 +207,11 @@ Partial Public Class FRM_M58_001
                     Case Else
                         'スプレッド入力値検証
                         If PI_WriteData_4 Is Nothing Then
-                            lngRet = cERR_NONE
+                            lngRet = Com01Def.C_OK
                             Continue For
                         Else
                             If PI_WriteData_4.Count = 0 Then
-                                lngRet = cERR_NONE
+                                lngRet = Com01Def.C_OK
                                 Continue For
                             End If
                         End If
@@ -232,20 +232,20 @@ Partial Public Class FRM_M58_001
                             ' Leaving here keeps lngRet at cERR_EXCEPTION, which makes Finally
                             ' roll back everything written so far, including rows from earlier
                             ' sheets.
-                            If lngRtn <> (FK01.cERR_NONE) Then
+                            If lngRtn <> (Com01Def.C_OK) Then
                                 Exit Try
                             End If
                         Case MstDef.defKousin.Add
                             '//インサート執行
                             lngRtn = MDL_M58_Main.m_clsExtraTnk.FncInsert(strTableNm, gexExt, False, PO_ErrMsg)
-                            If lngRtn <> (FK01.cERR_NONE) Then
+                            If lngRtn <> (Com01Def.C_OK) Then
                                 Exit Try
                             End If
 
                         Case MstDef.defKousin.Upd
                             '//アップデート執行
                             lngRtn = MDL_M58_Main.m_clsExtraTnk.FncUpdate(strTableNm, gexExt, False, PO_ErrMsg)
-                            If lngRtn <> (FK01.cERR_NONE) Then
+                            If lngRtn <> (Com01Def.C_OK) Then
                                 Exit Try
                             End If
 
@@ -258,14 +258,14 @@ Partial Public Class FRM_M58_001
             ' Cleared straight after the commit so Finally cannot roll back a committed
             ' transaction.
             blnTransStart = False
-            lngRet = cERR_NONE
+            lngRet = Com01Def.C_OK
 
         Catch ex As Exception
             Dim objStackTrace As New StackTrace()
             Dim objStackFrame As StackFrame = objStackTrace.GetFrame(0)
             PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & objStackFrame.GetMethod().ReflectedType.ToString() & vbCrLf & objStackFrame.GetMethod().Name
         Finally
-            If lngRet <> (FK01.cERR_NONE) And blnTransStart = True Then
+            If lngRet <> (Com01Def.C_OK) And blnTransStart = True Then
                 MDL_M58_Main.m_clsExtraTnk.m_Com01.RollBack()
                 blnTransStart = False
             End If
@@ -279,8 +279,8 @@ Partial Public Class FRM_M58_001
         Try
             ' Preset so that any exception, which the empty Catch swallows, still reaches the
             ' completed handler as cERR_EXCEPTION.
-            e.Result = cERR_EXCEPTION
-            Dim lngRet As Integer = cERR_EXCEPTION
+            e.Result = Com01Def.FUNCTION_UNDEF_ERR_CODE
+            Dim lngRet As Integer = Com01Def.FUNCTION_UNDEF_ERR_CODE
             lngRet = Me.KousinExtraTnk()
             e.Result = lngRet
         Catch ex As Exception
@@ -299,7 +299,7 @@ Partial Public Class FRM_M58_001
 
             ' KousinExtraTnk returns only cERR_EXCEPTION or cERR_NONE. A failed save leaves for
             ' the top screen, and a successful one resets the screen.
-            If CInt(e.Result) = FK01.cERR_EXCEPTION Then
+            If CInt(e.Result) = Com01Def.FUNCTION_UNDEF_ERR_CODE Then
                 '初期化時にエラーが発生した際にトップ画面へ戻す
                 Call FK01.FK01_FncToTopGamenEx(Me.Handle, strMSG)
             Else
@@ -347,7 +347,7 @@ Partial Public Class FRM_M58_001
             Me.Cursor = Cursors.WaitCursor
             Call Ani_ProgressRev1.StartDsp()
 
-            If Me.FncErrCheck_Key() <> FK01.cERR_NONE Then
+            If Me.FncErrCheck_Key() <> Com01Def.C_OK Then
                 Exit Try
             End If
 
@@ -390,9 +390,9 @@ Partial Public Class FRM_M58_001
         Try
 
             ' Stays cERR_EXCEPTION unless the load returns success or no data.
-            e.Result = cERR_EXCEPTION
+            e.Result = Com01Def.FUNCTION_UNDEF_ERR_CODE
 
-            Dim lngRet As Integer = cERR_EXCEPTION
+            Dim lngRet As Integer = Com01Def.FUNCTION_UNDEF_ERR_CODE
 
             m_ExtraTnk_1.Clear()
             m_ExtraTnk_2.Clear()
@@ -407,8 +407,8 @@ Partial Public Class FRM_M58_001
             Select Case lngRet
                 ' No data counts as success, so a work type with no records still opens with one
                 ' default row per sheet.
-                Case cERR_NONE, FK01.cWAR_NODATA
-                    e.Result = cERR_NONE
+                Case Com01Def.C_OK, Com01Def.C_ERR_NODATA
+                    e.Result = Com01Def.C_OK
                 Case Else
                     'NOP
             End Select
@@ -434,7 +434,7 @@ Partial Public Class FRM_M58_001
 
         Try
 
-            If CInt(e.Result) < cERR_NONE Then
+            If CInt(e.Result) < Com01Def.C_OK Then
                 '異常時は初期イメージで表示
                 Call SubChangeMode(MyMode.InitErr)
                 Call FK01.FK01_FncToTopGamenEx(Me.Handle, strMSG)
@@ -499,7 +499,7 @@ Partial Public Class FRM_M58_001
                     Next
 
                     '更新項目のロック
-                    If SetSpdCellLock(0, sheet.RowCount - 1, strMSG, spd) < cERR_NONE Then
+                    If SetSpdCellLock(0, sheet.RowCount - 1, strMSG, spd) < Com01Def.C_OK Then
                         Exit Try
                     End If
 
@@ -557,7 +557,7 @@ Partial Public Class FRM_M58_001
                     'データがない場合は一行追加する 20130930
 
                     '行追加
-                    If SpdAddRow(True, spd) < cERR_NONE Then
+                    If SpdAddRow(True, spd) < Com01Def.C_OK Then
                         Exit Try
                     End If
 
@@ -580,7 +580,7 @@ Partial Public Class FRM_M58_001
                 '***********************************************************************************
 
                 '空白行を追加 20130930
-                If SpdAddRow(False, spd) < cERR_NONE Then
+                If SpdAddRow(False, spd) < Com01Def.C_OK Then
                     Exit Try
                 End If
             Next

@@ -4,7 +4,7 @@ Imports GrapeCity.Win.Spread.Compatibility
 Imports FarPoint.Win.Spread
 
 Partial Public Class CutHistoryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     Private m_SpdRowBakcColor As Color = Color.White
     Private m_bAutoDenpyoBox As Boolean = False
@@ -128,8 +128,14 @@ Partial Public Class CutHistoryForm
             txtCutNo.Text = ""
             txtCutNo.Text = ""
             OrderNumberLabel.Text = ""
-            '  初期入力信号の発信 ... 各フォルダの移動ボタンの状態設定(フォルダ内を参照)
-            SubModeKeyInp()
+            ' 起動引数(呼出元ハンドル, データNo)付きで呼ばれた時はクイック表示、それ以外は切断No入力
+            If FK01.gstrAddParam.Length >= 3 AndAlso IsNumeric(FK01.gstrAddParam(2)) Then
+                If IsNumeric(FK01.gstrAddParam(1)) Then m_Yobidasimoto_Handle = CInt(FK01.gstrAddParam(1))
+                SubModeQuickDsp(CInt(FK01.gstrAddParam(2)))
+            Else
+                '  初期入力信号の発信 ... 各フォルダの移動ボタンの状態設定(フォルダ内を参照)
+                SubModeKeyInp()
+            End If
             bInit = True
 
         Catch ex As Exception

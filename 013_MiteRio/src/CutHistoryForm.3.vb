@@ -1,7 +1,7 @@
 Imports FarPoint.Win.Spread
 
 Partial Public Class CutHistoryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region " 定数定義 "
 
@@ -35,7 +35,8 @@ Partial Public Class CutHistoryForm
 
 #Region " Enter押下時、Tab動作に変換（共通） "
 
-    Private Sub NrmCtl_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub NrmCtl_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles _
+        btnMoveFirst.KeyDown, btnMovePrevious.KeyDown, btnMoveLast.KeyDown, btnMoveNext.KeyDown
 
         '****************************************
         '処理説明：Enter押下時、Tab動作に変換
@@ -461,14 +462,14 @@ PROC_EXIT:
 
             Const PROCRTN_OK As Integer = 0
 
-            ' Fields below fldId.Max are the displayed ones. Fields from Max to EndOfDef - 1 are
+            ' Fields below fldId.Count_Dsp are the displayed ones. Fields from Count_Dsp to Count_All - 1 are
             ' held but never shown. The Fld array is sized for all of them.
             With m_SpdInfo
                 .DanSuu = 1
                 .ColCnt_Dsp = 0
                 .ColCnt_All = 0
-                .FldCnt_Dsp = fldId.Max
-                .FldCnt_All = fldId.EndOfDef
+                .FldCnt_Dsp = fldId.Count_Dsp
+                .FldCnt_All = fldId.Count_All
                 ReDim .Fld(.FldCnt_All - 1)
                 .BlankCellStyleNm = C_STYLENAME_TEXT
                 .BlankCellValue = ""
@@ -479,7 +480,7 @@ PROC_EXIT:
             '-----------------------------------------------------------------------
             Dim idxFld As Integer
             With m_SpdInfo
-                For idxFld = 0 To fldId.Max - 1
+                For idxFld = 0 To fldId.Count_Dsp - 1
                     With .Fld(idxFld)
                         .Initialize()
                         .Nm = CType(idxFld, fldId).ToString
@@ -490,26 +491,26 @@ PROC_EXIT:
                         .CanEditAsNewRow = False
 
                         Select Case idxFld
-                            Case CType(fldId.NO, Integer) : .Retu = 0 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT_RIGHT : .ValueAsNewRow = ""
-                            Case CType(fldId.DAY, Integer) : .Retu = 1 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                            Case CType(fldId.TIME, Integer) : .Retu = 2 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                            Case CType(fldId.T_Code, Integer) : .Retu = 3 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                            Case CType(fldId.A1, Integer) : .Retu = 4 : .Dan = 0 : .CellStyleNm = C_STYLENAME_SUNPOU : .ValueAsNewRow = 0
-                            Case CType(fldId.A2, Integer) : .Retu = 5 : .Dan = 0 : .CellStyleNm = C_STYLENAME_SUNPOU : .ValueAsNewRow = 0
-                            Case CType(fldId.A3, Integer) : .Retu = 6 : .Dan = 0 : .CellStyleNm = C_STYLENAME_SUNPOU : .ValueAsNewRow = 0
-                            Case CType(fldId.A4, Integer) : .Retu = 7 : .Dan = 0 : .CellStyleNm = C_STYLENAME_SUNPOU : .ValueAsNewRow = 0
-                            Case CType(fldId.Hiduke, Integer) : .Retu = 8 : .Dan = 0 : .CellStyleNm = C_STYLENAME_JUR : .ValueAsNewRow = 0D
-                            Case CType(fldId.SurC_No, Integer) : .Retu = 9 : .Dan = 0 : .CellStyleNm = C_STYLENAME_SUR : .ValueAsNewRow = 0D
-                            Case CType(fldId.Juryo, Integer) : .Retu = 10 : .Dan = 0 : .CellStyleNm = C_STYLENAME_JUR : .ValueAsNewRow = 0D
-                            Case CType(fldId.To_Hspment_No, Integer) : .Retu = 11 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                            Case CType(fldId.Place, Integer) : .Retu = 12 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT_MID : .ValueAsNewRow = ""
-                            Case CType(fldId.Tanka, Integer) : .Retu = 13 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TANKA : .ValueAsNewRow = 0D
-                            Case CType(fldId.Kingaku, Integer) : .Retu = 14 : .Dan = 0 : .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = 0D
+                            Case CType(fldId.JLINE_NO, Integer) : .Retu = 0 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT_RIGHT : .ValueAsNewRow = ""
+                            Case CType(fldId.DENKU_RM, Integer) : .Retu = 1 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
+                            Case CType(fldId.HIN_CD, Integer) : .Retu = 2 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
+                            Case CType(fldId.LOT_NO, Integer) : .Retu = 3 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
+                            Case CType(fldId.SUNPOU_1, Integer) : .Retu = 4 : .Dan = 0 : .CellStyleNm = C_STYLENAME_SUNPOU : .ValueAsNewRow = 0
+                            Case CType(fldId.SUNPOU_2, Integer) : .Retu = 5 : .Dan = 0 : .CellStyleNm = C_STYLENAME_SUNPOU : .ValueAsNewRow = 0
+                            Case CType(fldId.SUNPOU_3, Integer) : .Retu = 6 : .Dan = 0 : .CellStyleNm = C_STYLENAME_SUNPOU : .ValueAsNewRow = 0
+                            Case CType(fldId.SUNPOU_4, Integer) : .Retu = 7 : .Dan = 0 : .CellStyleNm = C_STYLENAME_SUNPOU : .ValueAsNewRow = 0
+                            Case CType(fldId.TAN_JUR, Integer) : .Retu = 8 : .Dan = 0 : .CellStyleNm = C_STYLENAME_JUR : .ValueAsNewRow = 0D
+                            Case CType(fldId.INSU, Integer) : .Retu = 9 : .Dan = 0 : .CellStyleNm = C_STYLENAME_SUR : .ValueAsNewRow = 0D
+                            Case CType(fldId.JUR, Integer) : .Retu = 10 : .Dan = 0 : .CellStyleNm = C_STYLENAME_JUR : .ValueAsNewRow = 0D
+                            Case CType(fldId.SOUKO_RM, Integer) : .Retu = 11 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
+                            Case CType(fldId.G_TANKA_KBN, Integer) : .Retu = 12 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT_MID : .ValueAsNewRow = ""
+                            Case CType(fldId.GEN_TANKA, Integer) : .Retu = 13 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TANKA : .ValueAsNewRow = 0D
+                            Case CType(fldId.GENKA, Integer) : .Retu = 14 : .Dan = 0 : .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = 0D
                             ' Bikou is the only field marked editable as a new row.
-                            Case CType(fldId.Bikou, Integer) : .Retu = 15 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = "" : .CanEditAsNewRow = True
-                            Case CType(fldId.Del, Integer) : .Retu = 16 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT_RIGHT : .ValueAsNewRow = ""
+                            Case CType(fldId.BIKOU, Integer) : .Retu = 15 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = "" : .CanEditAsNewRow = True
+                            Case CType(fldId.LOT_RENBAN, Integer) : .Retu = 16 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT_RIGHT : .ValueAsNewRow = ""
 
-                            ' Every fldId value below Max needs its own Case. A new enum member
+                            ' Every fldId value below Count_Dsp needs its own Case. A new enum member
                             ' without one stops setup here, and the function returns -255 with
                             ' this message.
                             Case Else
@@ -519,7 +520,7 @@ PROC_EXIT:
                         End Select
 
                         ' Displayed and total column counts both grow to the rightmost Retu +
-                        ' ColSpan seen so far. For example, with a span of 1, Del at column 16
+                        ' ColSpan seen so far. For example, with a span of 1, LOT_RENBAN at column 16
                         ' gives 17 columns. Hidden fields extend ColCnt_All later, so the two
                         ' counts are equal at this point.
                         If .Retu + .ColSpan > m_SpdInfo.ColCnt_Dsp Then
@@ -532,13 +533,13 @@ PROC_EXIT:
                 ' Each hidden field gets its own column, starting right after the displayed ones.
                 ' nLastDan starts at -1, so the first hidden field stays at nLastRetu with Dan 0,
                 ' and every later field moves one column to the right. For example, with 17
-                ' displayed columns, Code lands in column 17 and ColCnt_All becomes 18.
+                ' displayed columns, Dummy lands in column 17 and ColCnt_All becomes 18.
                 Dim nLastRetu As Integer = m_SpdInfo.ColCnt_Dsp
                 Dim nLastDan As Integer = -1
                 '-----------------------------------------------------------------------
                 '表示しない項目の定義をセット
                 '-----------------------------------------------------------------------
-                For idxFld = fldId.Max To fldId.EndOfDef - 1
+                For idxFld = fldId.Count_Dsp To fldId.Count_All - 1
                     nLastDan += 1
                     If nLastDan > 0 Then
                         nLastDan = 0
@@ -555,8 +556,8 @@ PROC_EXIT:
                         .CanEditAsNewRow = False
 
                         Select Case idxFld
-                            Case CType(fldId.Code, Integer) : .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = 0
-                            ' Every fldId value from Max to EndOfDef - 1 needs its own Case here,
+                            Case CType(fldId.Dummy, Integer) : .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = 0
+                            ' Every fldId value from Count_Dsp to Count_All - 1 needs its own Case here,
                             ' or setup stops with nRtn left at -255.
                             Case Else
                                 PO_ErrMsg = "スプレッド項目情報の設定ロジックに不具合がありました。（→ " & THIS_FUNC_NAME & "）" & vbCrLf & _
@@ -632,7 +633,7 @@ PROC_EXIT:
                 ' Without warehouse use, this field is marked both not in use and not displayed,
                 ' and its header text is cleared. The column itself is hidden only when
                 ' SpdInitialize runs after this.
-                With m_SpdInfo.Fld(fldId.To_Hspment_No)
+                With m_SpdInfo.Fld(fldId.SOUKO_RM)
                     .IsYuko = False
                     .IsDisp = False
                     Me.spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""
@@ -642,12 +643,12 @@ PROC_EXIT:
             'ロット使用区分によるコントロール表示設定
             '-----------------------------------------------------------------------
             If gunyLOT_YOUHI = 0 Then
-                With m_SpdInfo.Fld(fldId.T_Code)
+                With m_SpdInfo.Fld(fldId.LOT_NO)
                     .IsYuko = False
                     .IsDisp = False
                     Me.spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""
                 End With
-                With m_SpdInfo.Fld(fldId.Del)
+                With m_SpdInfo.Fld(fldId.LOT_RENBAN)
                     .IsYuko = False
                     .IsDisp = False
                     Me.spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""
@@ -795,7 +796,7 @@ PROC_EXIT:
                 Next
 
                 Dim idxFld As Integer
-                For idxFld = 0 To fldId.Max - 1
+                For idxFld = 0 To fldId.Count_Dsp - 1
                     With m_SpdInfo.Fld(idxFld)
                         If .IsDisp = True Then
                             For idxRetu = .Retu To .Retu + .ColSpan - 1

@@ -7,7 +7,7 @@ Imports GrapeCity.Win.Editors
 Imports GrapeCity.Win
 
 Partial Public Class CutHistoryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "Windows フォーム デザイナーで必要です。"
 #End Region

@@ -5,7 +5,7 @@ Imports System.Text              '//stringbuilder
 Imports FarPoint.Win.Spread
 
 Partial Public Class CutHistoryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "読込処理"
 
@@ -55,7 +55,7 @@ Partial Public Class CutHistoryForm
             ' Every condition ends with AND. KAISYA_CD must stay the last condition so the WHERE
             ' clause stays well formed whether or not this filter is added.
             If PI_DelOnly = True Then
-                strSql.AppendLine(" CUTL.LOG_FL = " & genmLogKbn.LogDel & " AND ")
+                strSql.AppendLine(" CUTL.LOG_FL = " & genmLogKbn.Delete & " AND ")
             End If
             strSql.AppendLine(" CUTL.KAISYA_CD = '" & gstrKaiCd & "' ")
             strSql.AppendLine("ORDER BY ")
@@ -561,7 +561,7 @@ Partial Public Class CutHistoryForm
             End With
 
             'コード参照画面呼出
-            If ShowSansyo(Me, "伝票No", ColStyles, DataLst, PO_SelIdx, False) <> 0 Then
+            If FK05.ShowSansyo(Me, "伝票No", ColStyles, DataLst, PO_SelIdx, False) <> 0 Then
                 'キャンセル
                 Exit Try
             End If

@@ -1,5 +1,5 @@
 Partial Public Class CutHistoryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "画面コントロール"
 

@@ -11,7 +11,7 @@ Imports DB = ORMapping.DB
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class CutHistoryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     'Form は Dispose をオーバーライドして、コンポーネントの一覧をクリーンアップします。
     <System.Diagnostics.DebuggerNonUserCode()> _

@@ -74,9 +74,9 @@ Partial Public Class CutSlipSearchForm
     '-------------------------------------------------------------------------------
     Private Function MyInitialize(ByRef PO_ErrMsg As String) As Integer
 
-        ' Stays C_ERROR unless every step below succeeds. Each GoTo exit keeps C_ERROR with
+        ' Stays C_ERR unless every step below succeeds. Each GoTo exit keeps C_ERR with
         ' PO_ErrMsg set by the failing call.
-        MyInitialize = C_ERROR
+        MyInitialize = C_ERR
 
         Try
 
@@ -121,8 +121,8 @@ Partial Public Class CutSlipSearchForm
                 .RowCount = 0
 
             End With
-            ' The CHK column stays bound so its data is kept, but it is never shown.
-            spd1_Main.Columns(CInt(colIdx.CHK)).Visible = False         ' チェックボックス [画面上は非表示] でﾃﾞｰﾀだけもっておく。
+            ' The mark column (LOG_FL_Dsp) starts hidden; the log-data setting below decides whether it is shown.
+            spd1_Main.Columns(CInt(colIdx.LOG_FL_Dsp)).Visible = False
             '------------------------- 初期設定（明細）end -----------------------------
 
             '=== とりあえずここで
@@ -130,12 +130,12 @@ Partial Public Class CutSlipSearchForm
             SetNrmCtlProperty()
 
             'ショートカットキーの設定
-            If SetShortcutsAll(PO_ErrMsg) <> C_NORMAL Then
+            If SetShortcutsAll(PO_ErrMsg) <> C_OK Then
                 GoTo LABEL_MyInitialize_EXIT
             End If
 
 
-            If FK04_SetCombo_Jigyou(True, PO_ErrMsg, cboJigyou) < C_NORMAL Then
+            If FK04_SetCombo_Jigyou(True, PO_ErrMsg, cboJigyou) < C_OK Then
                 GoTo LABEL_MyInitialize_EXIT
             End If
 
@@ -147,18 +147,18 @@ Partial Public Class CutSlipSearchForm
             m_sSearchYmd_2_Def = ""
             InitJoken()
 
-            If DispSetting_By_DenpyoKinou(PO_ErrMsg) <> C_NORMAL Then
+            If DispSetting_By_DenpyoKinou(PO_ErrMsg) <> C_OK Then
                 GoTo LABEL_MyInitialize_EXIT
             End If
 
             ' The log-data filter panel and the RirekiNo column are shown or hidden together.
-            If m_InitialCond.Default_LogData = GprCut.LOG_DATA_INIT.UnDisp Then
+            If m_InitialCond.Default_LogData = genmFK03CutInitialCond_LogData.OutOfUse Then
                 lblLogData_Title.Visible = False
                 With pnlLogData
                     .Enabled = False
                     .Visible = False
                 End With
-                spd1_Main.Columns(CInt(colIdx.RirekiNo)).Visible = False
+                spd1_Main.Columns(CInt(colIdx.LOG_FL_Dsp)).Visible = False
 
             Else
                 lblLogData_Title.Visible = True
@@ -166,7 +166,7 @@ Partial Public Class CutSlipSearchForm
                     .Enabled = True
                     .Visible = True
                 End With
-                spd1_Main.Columns(CInt(colIdx.RirekiNo)).Visible = True
+                spd1_Main.Columns(CInt(colIdx.LOG_FL_Dsp)).Visible = True
             End If
 
             If m_InitialCond.CanMultiSelect Then
@@ -184,7 +184,7 @@ Partial Public Class CutSlipSearchForm
             ' Select starts disabled. Nothing can be chosen until a search has filled the grid.
             btnSelect.Enabled = False
             lblSrsrchTop.Text = ""
-            MyInitialize = C_NORMAL
+            MyInitialize = C_OK
 
         Catch ex As Exception
             Dim l_st As StackFrame = New StackTrace().GetFrame(0)
@@ -221,7 +221,7 @@ LABEL_MyInitialize_EXIT:
             RestoreColWidth()
 
             '詳細検索 を初期表示時は非表示にする.
-            If ShrinkJoken2Panel(l_sErrMsg) <> C_NORMAL Then
+            If ShrinkJoken2Panel(l_sErrMsg) <> C_OK Then
                 MessageBox.Show(l_sErrMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
             ' ShrinkJoken2Panel failing is reported but does not stop the load.
@@ -230,7 +230,7 @@ LABEL_MyInitialize_EXIT:
             'フォーム位置とサイズを設定ファイルから復元
 
             'ウィンドウState
-            If Com05_IniGet(gstrMyPgIniFullPath, m_sIniSectionNm, "WindowState", l_sBuf) = C_NORMAL AndAlso IsNumeric(l_sBuf) Then
+            If Com05_IniGet(gstrMyPgIniFullPath, m_sIniSectionNm, "WindowState", l_sBuf) = C_OK AndAlso IsNumeric(l_sBuf) Then
                 ' A saved Minimized state is not restored. The form is placed top-right instead,
                 ' so it cannot reopen out of sight. Saved bounds are applied only in the normal
                 ' state, and each value only if it is numeric.
@@ -240,19 +240,19 @@ LABEL_MyInitialize_EXIT:
                     Case FormWindowState.Minimized
                         COM09_LocateForm(Me, Com09_PosH.Right, Com09_PosV.Top)
                     Case Else
-                        If Com05_IniGet(gstrMyPgIniFullPath, m_sIniSectionNm, "GamenLeft", l_sBuf) = C_NORMAL AndAlso IsNumeric(l_sBuf) Then
+                        If Com05_IniGet(gstrMyPgIniFullPath, m_sIniSectionNm, "GamenLeft", l_sBuf) = C_OK AndAlso IsNumeric(l_sBuf) Then
                             Me.Left = CInt(l_sBuf)
                         End If
 
-                        If Com05_IniGet(gstrMyPgIniFullPath, m_sIniSectionNm, "GamenTop", l_sBuf) = C_NORMAL AndAlso IsNumeric(l_sBuf) Then
+                        If Com05_IniGet(gstrMyPgIniFullPath, m_sIniSectionNm, "GamenTop", l_sBuf) = C_OK AndAlso IsNumeric(l_sBuf) Then
                             Me.Top = CInt(l_sBuf)
                         End If
 
-                        If Com05_IniGet(gstrMyPgIniFullPath, m_sIniSectionNm, "GamenWidth", l_sBuf) = C_NORMAL AndAlso IsNumeric(l_sBuf) Then
+                        If Com05_IniGet(gstrMyPgIniFullPath, m_sIniSectionNm, "GamenWidth", l_sBuf) = C_OK AndAlso IsNumeric(l_sBuf) Then
                             Me.Width = CInt(l_sBuf)
                         End If
 
-                        If Com05_IniGet(gstrMyPgIniFullPath, m_sIniSectionNm, "GamenHeight", l_sBuf) = C_NORMAL AndAlso IsNumeric(l_sBuf) Then
+                        If Com05_IniGet(gstrMyPgIniFullPath, m_sIniSectionNm, "GamenHeight", l_sBuf) = C_OK AndAlso IsNumeric(l_sBuf) Then
                             Me.Height = CInt(l_sBuf)
                         End If
                 End Select
@@ -385,7 +385,7 @@ LABEL_MyInitialize_EXIT:
             ' Only these close reasons are turned into a hide. Other reasons, or LetFormClose =
             ' True, let the form really close and be disposed.
             Case CloseReason.None, CloseReason.UserClosing, CloseReason.ApplicationExitCall
-                If m_SansyoInfo.LetFormClose = False Then
+                If CutLookup.m_SansyoInfo.LetFormClose = False Then
                     '明細選択行位置を退避
                     l_oSheet = Me.spd1_Main
                     ' Remembers one row index for when the form is shown again. In multi-select
@@ -535,7 +535,8 @@ LABEL_MyInitialize_EXIT:
 #End Region
 
 #Region "radCheckMk_KeyDown ラジオエリアの処理"
-    Private Sub radCheckMk_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub radCheckMk_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles _
+        radLogData_Include.KeyDown, radLogData_Declude.KeyDown, radSortField_DenYmd.KeyDown, radSortField_DenNo.KeyDown, radSortOrder_Desc.KeyDown, radSortOrder_Asc.KeyDown
         If CtlDef.GetCustomControlIsDroppedDown(sender) Then Exit Sub
 
         Select Case e.KeyCode

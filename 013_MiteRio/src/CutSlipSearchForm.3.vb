@@ -130,8 +130,8 @@ Partial Public Class CutSlipSearchForm
     '   2010.06.08
     '-------------------------------------------------------
     Private Function SetShortcutsAll(ByRef PO_ErrMsg As String) As Integer
-        ' The result starts as failure, so any exception returns EXIT_ABNORMAL with PO_ErrMsg set.
-        SetShortcutsAll = EXIT_ABNORMAL
+        ' The result starts as failure, so any exception returns C_ERR with PO_ErrMsg set.
+        SetShortcutsAll = C_ERR
         Dim lstCtlNoSetShortcut As New List(Of String)
 
         Try
@@ -142,7 +142,7 @@ Partial Public Class CutSlipSearchForm
 
             CtlDef.SetShortcuts(Me, GcShortcut1, lstCtlNoSetShortcut.ToArray(), True)
 
-            SetShortcutsAll = EXIT_SUCCEED
+            SetShortcutsAll = C_OK
         Catch ex As Exception
             ' The message carries the type and name of the method that raised it, taken from the
             ' current stack frame.
@@ -162,14 +162,14 @@ Partial Public Class CutSlipSearchForm
         Dim pStr As String = ""
 
         Try
-            ' Columns 0 through colIdx.Knsk_Long must exist in the sheet, or Columns(i) fails.
-            For i As Integer = 0 To CutSlipSearchForm.colIdx.Knsk_Long
+            ' Columns 0 through colIdx.INPMAN_RM must exist in the sheet, or Columns(i) fails.
+            For i As Integer = 0 To CutSlipSearchForm.colIdx.INPMAN_RM
                 With spd1_Main.Columns(i)
                     If .Visible Then
                         ' Only visible columns are restored. A missing key, a non-numeric entry or
                         ' a width under 5 keeps the current width. The key uses the enum name,
                         ' e.g. "ColWidth_JyutyuNO".
-                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.m_sIniSectionNm, "ColWidth_" & CType(i, CutSlipSearchForm.colIdx).ToString(), pStr) = FK01.EXIT_SUCCEED AndAlso IsNumeric(pStr) AndAlso CInt(pStr) >= 5 Then
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.m_sIniSectionNm, "ColWidth_" & CType(i, CutSlipSearchForm.colIdx).ToString(), pStr) = C_OK AndAlso IsNumeric(pStr) AndAlso CInt(pStr) >= 5 Then
                             ' CInt rounds, so a stored "12.6" gives 13. A numeric entry too large
                             ' for Integer throws, and the columns after it are left unrestored.
                             .Width = CInt(pStr)
@@ -197,7 +197,7 @@ Partial Public Class CutSlipSearchForm
     Private Sub SaveColWidth()
         ' Every column is written, hidden ones included, although restore skips hidden ones. There
         ' is no Try here, so an exception goes to the caller.
-        For i As Integer = 0 To CutSlipSearchForm.colIdx.Knsk_Long
+        For i As Integer = 0 To CutSlipSearchForm.colIdx.INPMAN_RM
             Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.m_sIniSectionNm, "ColWidth_" & CType(i, CutSlipSearchForm.colIdx).ToString(), CStr(spd1_Main.Columns(i).Width))
         Next
     End Sub
@@ -317,7 +317,7 @@ Partial Public Class CutSlipSearchForm
     '       0以外：失敗
     '---------------------------------------------------------------------------------------------
     Private Function DispSetting_By_DenpyoKinou(ByRef PO_ErrMsg As String) As Integer
-        DispSetting_By_DenpyoKinou = EXIT_ABNORMAL
+        DispSetting_By_DenpyoKinou = C_ERR
 
         Try
             PO_ErrMsg = ""
@@ -342,7 +342,7 @@ Partial Public Class CutSlipSearchForm
                 Me.lblJyuNo_Between.Visible = False
                 ' Because this column is hidden, RestoreColWidth leaves its width as it is if run
                 ' after this.
-                Me.spd1_Main.Columns(colIdx.JyutyuNO).Visible = False
+                Me.spd1_Main.Columns(colIdx.JYU_NO).Visible = False
 
                 '----------------------------------------------
                 '受注日、得意先
@@ -367,7 +367,7 @@ Partial Public Class CutSlipSearchForm
 
             End If
 
-            DispSetting_By_DenpyoKinou = EXIT_SUCCEED
+            DispSetting_By_DenpyoKinou = C_OK
         Catch ex As Exception
             Dim st As System.Diagnostics.StackFrame = (New System.Diagnostics.StackTrace()).GetFrame(0)
             PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & st.GetMethod().ReflectedType.ToString & vbCrLf & st.GetMethod().Name
@@ -376,7 +376,7 @@ Partial Public Class CutSlipSearchForm
     End Function
 
     Private Function ShrinkJoken2Panel(ByRef PO_ErrMsg As String) As Integer
-        ShrinkJoken2Panel = EXIT_ABNORMAL
+        ShrinkJoken2Panel = C_ERR
 
         Dim objControl As Control = New Control
         Dim objChildControl As Control = New Control
@@ -424,7 +424,7 @@ Partial Public Class CutSlipSearchForm
             '詳細検索枠の長さをパネルの大きさから求める
             m_nGrpJoken2Height_Disp = nPnlBottom + 24
 
-            ShrinkJoken2Panel = EXIT_SUCCEED
+            ShrinkJoken2Panel = C_OK
         Catch ex As Exception
             Dim st As System.Diagnostics.StackFrame = (New System.Diagnostics.StackTrace()).GetFrame(0)
             PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & st.GetMethod().ReflectedType.ToString & vbCrLf & st.GetMethod().Name
@@ -432,7 +432,7 @@ Partial Public Class CutSlipSearchForm
     End Function
 
     Private Function ErrCheck_Joken(ByRef PO_FocusCtl As Control, ByRef PO_ErrMsg As String) As Integer
-        ErrCheck_Joken = EXIT_ABNORMAL
+        ErrCheck_Joken = C_ERR
 
         Try
             PO_FocusCtl = Nothing
@@ -539,7 +539,7 @@ Partial Public Class CutSlipSearchForm
                 End If
             End If
 
-            ErrCheck_Joken = EXIT_SUCCEED
+            ErrCheck_Joken = C_OK
         Catch ex As Exception
             Dim st As System.Diagnostics.StackFrame = (New System.Diagnostics.StackTrace()).GetFrame(0)
             PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & st.GetMethod().ReflectedType.ToString & vbCrLf & st.GetMethod().Name
@@ -570,13 +570,13 @@ Partial Public Class CutSlipSearchForm
                 '----------------------------------------------------------------
                 '検索条件のエラーチェック
                 '----------------------------------------------------------------
-                If ErrCheck_Joken(objErrControl, sErrMsg) <> FK01.EXIT_SUCCEED Then Exit Sub
+                If ErrCheck_Joken(objErrControl, sErrMsg) <> C_OK Then Exit Sub
 
 
                 '----------------------------------------------------------------
                 ' SQL文を作る、表示件数のチェック
                 '----------------------------------------------------------------
-                If MakeSqlRead(m_sSql, sErrMsg) <> FK01.EXIT_SUCCEED Then Exit Sub
+                If MakeSqlRead(m_sSql, sErrMsg) <> C_OK Then Exit Sub
             End If
 
             ' Zero means no limit and the label is blanked. Otherwise 1000 shows as

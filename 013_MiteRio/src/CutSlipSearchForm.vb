@@ -72,12 +72,6 @@ Partial Public Class CutSlipSearchForm
     Private Const C_URIDSP_PGID As String = "D63S"
 
     ''' <summary>
-    ''' 売上画面の実行ファイル名
-    ''' </summary>
-    ''' <remarks></remarks>
-    Private Const C_URIDSP_EXENAME As String = "SeldaFen_D63S.exe"
-
-    ''' <summary>
     ''' 初期表示条件
     ''' </summary>
     ''' <remarks></remarks>

@@ -246,7 +246,7 @@ Private Sub ProductionHistoryForm_FormClosing(sender As System.Object, e As Syst
     Try
 
         '更新、参照用クラスの開放
-        Call EndSansyo()
+        Call FK03PRD.EndSansyo()
 
         '終了ログ出力
         Call FK01_WriteOpeLog("終了", "")
@@ -335,7 +335,7 @@ Private Sub txtDenNo_KeyDown(sender As System.Object, e As System.Windows.Forms.
             If txtDenNo.ReadOnly = False Then
 
                 e.Handled = True
-                Dim intRtn As Int32 = ShowSansyo(Me, aryDen, False, False, _
+                Dim intRtn As Int32 = FK03PRD.ShowSansyo(Me, aryDen, False, False, _
                         genmFK03PRDInitialCond_LogData.Include)
                 ' Brings this form back to the front after the lookup dialog closes.
                 Call FK01_FncToTopGamen(Me.Handle, "")
@@ -380,7 +380,7 @@ Private Sub txtDenNo_KeyDown(sender As System.Object, e As System.Windows.Forms.
             '未入力の場合は生産照会を呼ぶ
             If Trim(txtDenNo.Text) = "" Then
 
-                Dim intRtn As Int32 = ShowSansyo(Me, aryDen, False, False, _
+                Dim intRtn As Int32 = FK03PRD.ShowSansyo(Me, aryDen, False, False, _
                         genmFK03PRDInitialCond_LogData.Include)
                 Call FK01_FncToTopGamen(Me.Handle, "")
 
@@ -433,7 +433,7 @@ Private Sub txtDenNo_Validating(sender As System.Object, e As System.ComponentMo
     If txtDenNo.Modified = True Then
 
         If txtDenNo.Text <> "" Then
-            intRtn = GetDenpyoLstWithLog(CInt(txtDenNo.Text), aryDen, strErrorMessage)
+            intRtn = FK03PRD.GetDenpyoLstWithLog(CInt(txtDenNo.Text), aryDen, strErrorMessage)
             If intRtn = RTN_OK Then '読込成功
 
                 ' idx starts at 0 so a single match is used directly. With more than one match,

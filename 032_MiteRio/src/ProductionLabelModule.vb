@@ -121,7 +121,7 @@ Module ProductionLabelModule
             strSql.AppendLine("H.START_YMD, ")                                                  '3:
             strSql.AppendLine("H.END_YMD, ")                                                    '4:
             ' Any status other than the two named values is shown as 完成.
-            strSql.AppendLine("CASE H.PRD_STATE WHEN " & FK01.enmSeizoStatus.Mikanryo & " THEN '未着手' WHEN " & FK01.enmSeizoStatus.Seizoutyu & " THEN '生産中' ELSE '完成' END AS PRD_STATE, ")                    '5:
+            strSql.AppendLine("CASE H.PRD_STATE WHEN " & FKDef.genmPrdState.Mi & " THEN '未着手' WHEN " & FKDef.genmPrdState.Start & " THEN '生産中' ELSE '完成' END AS PRD_STATE, ")                    '5:
             strSql.AppendLine("H.KANSEIHIN_CD, ")                                               '6:
             strSql.AppendLine("H.SUNPOU_1 AS HD_SUNPOU_1, ")                                    '7:
             strSql.AppendLine("H.SUNPOU_2 AS HD_SUNPOU_2, ")                                    '8:

@@ -6,6 +6,18 @@ Imports FKCom.Dk
 
 Partial Public Class CLS_M32_Toksk
 
+    ' Written for this file, whose code uses these names: the result codes are the ones the rest
+    ' of this class returns (-115 lock, -100 changed by another terminal, -150 deleted; callers
+    ' such as MDL_F01_Toksk test FncLockMyRec for -150), and the texts name the table and key in
+    ' the error messages.
+    Private Const defErr_Lock As Integer = -115         'ロックエラー(他の端末で処理中)
+    Private Const defErr_ConCurr As Integer = -100      '他の端末で更新済み(カウンタ不一致)
+    Private Const defErr_NotCurr As Integer = -150      '他の端末で削除済み
+    Private Const TBLI_TOKSK_FIX As String = "得意先マスタ"
+    Private Const KEY_TOKSK_CD As String = "得意先コード"
+    Private Const KEY_SEQSK_CD As String = "請求先コード"
+    Private Const MSG_COPY_FROM_SEQSK As String = "請求先からの複写"
+
     ''
     '' Summary     : 得意先データで正式テーブル(M32_TOKSK)を更新
     ''
@@ -24,7 +36,7 @@ Partial Public Class CLS_M32_Toksk
         Dim cErr As Com01Def.Com01Err
         ' This starts as defNG, so every path that skips the assignment of defOK, including a
         ' zero-row update and an exception, returns failure.
-        Dim iFncRc As Integer = defNG
+        Dim iFncRc As Integer = Com01Def.C_ERR
 
         strSql = New StringBuilder
 
@@ -186,7 +198,7 @@ Partial Public Class CLS_M32_Toksk
 
             End Select
 
-            iFncRc = defOK
+            iFncRc = Com01Def.C_OK
 L_Exit_Function:
 
         Catch objException As Exception
@@ -221,7 +233,7 @@ L_Exit_Function:
         Dim cErr As Com01Def.Com01Err
         Dim bTransStart As Boolean = False
         Dim iFncRc As Integer
-        Dim iFuncRet As Integer = defNG
+        Dim iFuncRet As Integer = Com01Def.C_ERR
 
         Try
 
@@ -259,7 +271,7 @@ L_Exit_Function:
             ' defLockCntrNew skips the counter comparison, so deleting only needs the row to exist
             ' and to be lockable. The update lock from FncLockMyRec is held until the surrounding
             ' transaction ends. A lock failure returns the lock's own code.
-            If iFncRc <> defOK Then
+            If iFncRc <> Com01Def.C_OK Then
                 iFuncRet = iFncRc
                 GoTo L_Exit_Function
 
@@ -329,7 +341,7 @@ L_Exit_Function:
                 bTransStart = False
             End If
 
-            iFuncRet = defOK
+            iFuncRet = Com01Def.C_OK
 
 L_Exit_Function:
 
@@ -342,7 +354,7 @@ L_Exit_Function:
         Finally
             ' A rollback happens on every failure, including an exception, since iFuncRet is then
             ' still defNG. It happens only when this call started the transaction itself.
-            If iFuncRet <> defOK And PI_CanCommit And bTransStart Then
+            If iFuncRet <> Com01Def.C_OK And PI_CanCommit And bTransStart Then
                 m_Com01.RollBack()
                 bTransStart = False
             End If
@@ -362,14 +374,14 @@ L_Exit_Function:
         ' For a customer that is not a billing parent, the billing terms in PI_Struct are
         ' overwritten with those of its billing customer SEQSK_CD, so typed-in values for these
         ' fields are replaced. A parent is returned unchanged with defOK.
-        Dim iFNC As Integer = defNG
+        Dim iFNC As Integer = Com01Def.C_ERR
 
         Try
 
             PO_ErrMsg = ""
 
             If PI_Struct.OYA_FL = genmOyaFl.Oya Then
-                iFNC = defOK
+                iFNC = Com01Def.C_OK
                 Exit Try
             End If
 
@@ -377,7 +389,7 @@ L_Exit_Function:
             '　請求先のデータを取得する
             '　データは m_myData へ返却する
             '
-            If GetOneToksk(PI_Struct.SEQSK_CD, PO_ErrMsg, defFindSiyoKbn.All) <> defOK Then
+            If GetOneToksk(PI_Struct.SEQSK_CD, PO_ErrMsg, defFindSiyoKbn.All) <> Com01Def.C_OK Then
                 ' This replaces any message set by GetOneToksk.
                 PO_ErrMsg = "請求先の取得に失敗しました"
                 Exit Try
@@ -440,7 +452,7 @@ L_Exit_Function:
             PI_Struct.YSN_R_GAK = 0                 ' 入金予定額
             PI_Struct.SOUSAI_SIRSK_CD = ""          ' 相殺仕入先CD
 
-            iFNC = defOK
+            iFNC = Com01Def.C_OK
 
         Catch objException As Exception
             Dim objTrace As New StackTrace
@@ -468,7 +480,7 @@ L_Exit_Function:
         Dim cErr As Com01Def.Com01Err
         Dim iFNC As Integer
 
-        Dim iFncRet As Integer = defNG
+        Dim iFncRet As Integer = Com01Def.C_ERR
 
         strSql = New StringBuilder
 
@@ -477,7 +489,7 @@ L_Exit_Function:
             PO_ErrMsg = ""
 
             If PI_Struct.OYA_FL = 0 Then
-                iFncRet = defOK
+                iFncRet = Com01Def.C_OK
                 Exit Try
             End If
 
@@ -488,9 +500,9 @@ L_Exit_Function:
             ' A result of 15 ends with defOK and no UPDATE. Any other result other than defOK
             ' returns defNG with the lock's message.
             If iFNC = 15 Then
-                iFncRet = defOK
+                iFncRet = Com01Def.C_OK
                 Exit Try
-            ElseIf iFNC <> defOK Then
+            ElseIf iFNC <> Com01Def.C_OK Then
                 Exit Try
             End If
 
@@ -563,7 +575,7 @@ L_Exit_Function:
 
             End Select
 
-            iFncRet = defOK
+            iFncRet = Com01Def.C_OK
 
         Catch objException As Exception
 
@@ -590,7 +602,7 @@ L_Exit_Function:
         Dim strSql As String            'SQL文編集用
 
         Dim objRecordSet As DataSet = Nothing       'レコードセット
-        Dim iFncRc As Integer = defNG
+        Dim iFncRc As Integer = Com01Def.C_ERR
 
         Try
 
@@ -641,7 +653,7 @@ L_Exit_Function:
             ' Setting this to Nothing stops the Finally block from disposing it a second time.
             objRecordSet.Dispose()
             objRecordSet = Nothing
-            iFncRc = defOK
+            iFncRc = Com01Def.C_OK
 
 L_Exit_Function:
             '処理終了

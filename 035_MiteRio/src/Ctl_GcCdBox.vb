@@ -70,6 +70,8 @@ Public Class Ctl_GcCdBox
     Public usrHyoumen As gtypHyoumen_Rec
     ''' <summary>加工種情報</summary>
     Public usrKakousyu As gtypBnr_Rec
+    ''' <summary>現場情報</summary>
+    Public usrGenba As gtypGenba_Rec
 
     ''' <summary>略称</summary>
     Public m_Rm As String
@@ -290,6 +292,105 @@ Public Class Ctl_GcCdBox
         End Get
     End Property
 
+    ''' <summary>得意先コードの入力欄(現場を参照するときの得意先)</summary>
+    Protected m_TokskCdText As Control
+    ''' <summary>現場コードの入力欄</summary>
+    Protected m_GenbaCdText As Control
+    ''' <summary>商品分類１～３の入力欄(商品分類２・３を参照するときの上位分類)</summary>
+    Protected m_HinBnrCd1Text As Control
+    Protected m_HinBnrCd2Text As Control
+    Protected m_HinBnrCd3Text As Control
+    ''' <summary>単品フラグでの絞込み</summary>
+    Protected m_NeedTanpinFl As FKDef.genmFindTapinFl
+    ''' <summary>在庫不要の倉庫も取得するか</summary>
+    Protected m_GetSoukoZaikoNotNeed As Boolean
+
+    ''' <summary>得意先コードの入力欄</summary>
+    Public Property orgTokskCdText() As Control
+        Set(ByVal Value As Control)
+            ' Its text is the customer code of the Genba lookup in CdCheck and ShowSansyo.
+            m_TokskCdText = Value
+        End Set
+        Get
+            Return m_TokskCdText
+        End Get
+    End Property
+
+    ''' <summary>現場コードの入力欄</summary>
+    Public Property orgGenbaCdText() As Control
+        Set(ByVal Value As Control)
+            ' Kept for the forms that set it; no lookup of this box takes a site code as a
+            ' condition (every form sets Nothing).
+            m_GenbaCdText = Value
+        End Set
+        Get
+            Return m_GenbaCdText
+        End Get
+    End Property
+
+    ''' <summary>商品分類１の入力欄</summary>
+    Public Property orgHinBnrCd1Text() As Control
+        Set(ByVal Value As Control)
+            ' Its text limits the HinBnr2 and HinBnr3 lookups to the categories under it.
+            m_HinBnrCd1Text = Value
+        End Set
+        Get
+            Return m_HinBnrCd1Text
+        End Get
+    End Property
+
+    ''' <summary>商品分類２の入力欄</summary>
+    Public Property orgHinBnrCd2Text() As Control
+        Set(ByVal Value As Control)
+            ' Its text limits the HinBnr3 lookup to the categories under it.
+            m_HinBnrCd2Text = Value
+        End Set
+        Get
+            Return m_HinBnrCd2Text
+        End Get
+    End Property
+
+    ''' <summary>商品分類３の入力欄</summary>
+    Public Property orgHinBnrCd3Text() As Control
+        Set(ByVal Value As Control)
+            ' No category hangs under category 3 (M51_HIN_BNR keeps only HIN_BNR_CD1 and
+            ' HIN_BNR_CD2 as parents), so no lookup reads it.
+            m_HinBnrCd3Text = Value
+        End Set
+        Get
+            Return m_HinBnrCd3Text
+        End Get
+    End Property
+
+    ''' <summary>単品フラグでの絞込み</summary>
+    Public Property orgNeedTanpinFl() As FKDef.genmFindTapinFl
+        Set(ByVal Value As FKDef.genmFindTapinFl)
+            ' Passed to the item search in CdCheck and ShowSansyo; All adds no condition.
+            m_NeedTanpinFl = Value
+        End Set
+        Get
+            Return m_NeedTanpinFl
+        End Get
+    End Property
+
+    ''' <summary>在庫不要の倉庫も取得するか</summary>
+    Public Property orgGetSoukoZaikoNotNeed() As Boolean
+        Set(ByVal Value As Boolean)
+            ' Every form sets True (all warehouses), which is what the warehouse search returns;
+            ' it takes no stock condition.
+            m_GetSoukoZaikoNotNeed = Value
+        End Set
+        Get
+            Return m_GetSoukoZaikoNotNeed
+        End Get
+    End Property
+
+    ''' <summary>条件の入力欄の文字列(入力欄の指定がなければ "")</summary>
+    Private Function GetCondText(ByVal PI_Ctl As Control) As String
+        If PI_Ctl Is Nothing Then Return ""
+        Return Trim(PI_Ctl.Text)
+    End Function
+
     ''' <summary>コンストラクタ</summary>
     Public Sub New()
         ' The base editor is built first, so SideButtons exists before it is cleared.
@@ -372,6 +473,8 @@ Public Class Ctl_GcCdBox
         m_LotFl = FK02.FK02Hin_LotFlParam.All
         ' All four product and lot filters start at All.
         m_LotFlLock = FK02.FK02Hin_LotFlParam.All
+        m_NeedTanpinFl = FKDef.genmFindTapinFl.All
+        m_GetSoukoZaikoNotNeed = True
     End Sub
 
     ''' <summary>フォーカス取得時の処理</summary>
@@ -523,6 +626,11 @@ Public Class Ctl_GcCdBox
                 Format = gusrEditerCharSet_MstCd.Format
                 ImeMode = gusrEditerCharSet_MstCd.ImeMode
             Case CdBoxMstType.Nounyu
+                MaxLength = 14
+                Format = gusrEditerCharSet_MstCd.Format
+                ImeMode = gusrEditerCharSet_MstCd.ImeMode
+            Case CdBoxMstType.Genba
+                ' M33_GENBA.GENBA_CD is 14 characters, the same as the delivery codes.
                 MaxLength = 14
                 Format = gusrEditerCharSet_MstCd.Format
                 ImeMode = gusrEditerCharSet_MstCd.ImeMode
@@ -722,6 +830,21 @@ Public Class Ctl_GcCdBox
                 m_Rm = Trim(usrNounyu.NOUNYU_RM)
                 m_Nm1 = Trim(usrNounyu.NOUNYU_NM1)
                 m_Nm2 = Trim(usrNounyu.NOUNYU_NM2)
+            Case CdBoxMstType.Genba
+                ' The customer code comes from orgTokskCdText.
+                nRec = FK02_Search_Genba(GetCondText(m_TokskCdText), Me.Text, False, m_SiyoFlg)
+                usrGenba = gusrFK02_Genba
+
+                If (nRec <> 15 Or m_InvalidCdClear) AndAlso (Me.Text.Trim <> usrGenba.GENBA_CD.Trim) Then
+                    Me.Modified = True
+                    Me.Text = Trim(usrGenba.GENBA_CD)
+                End If
+                If m_RmLbl IsNot Nothing Then m_RmLbl.Text = Trim(usrGenba.GENBA_RM)
+                If m_Nm1Lbl IsNot Nothing Then m_Nm1Lbl.Text = Trim(usrGenba.GENBA_NM1)
+                If m_Nm2Lbl IsNot Nothing Then m_Nm2Lbl.Text = Trim(usrGenba.GENBA_NM2)
+                m_Rm = Trim(usrGenba.GENBA_RM)
+                m_Nm1 = Trim(usrGenba.GENBA_NM1)
+                m_Nm2 = Trim(usrGenba.GENBA_NM2)
             ' Chokuso passes an empty first argument and an empty last argument in CdCheck.
             Case CdBoxMstType.Chokuso
                 nRec = FK02_Search_Chokuso("", Me.Text, False, m_SiyoFlg, "")
@@ -779,7 +902,7 @@ Public Class Ctl_GcCdBox
                 ' passed as 0, while ShowSansyo passes m_KouseihinFLock, m_LotFl and m_LotFlLock.
                 ' A code can therefore pass this check without passing the lookup screen's
                 ' filters.
-                nRec = FK02_Search_Hin(Me.Text, False, m_SiyoFlg, "", "", "", intKseihinFl, 0, 0, m_KouseihinFl, 0, 0, 0)
+                nRec = FK02_Search_Hin(Me.Text, False, m_SiyoFlg, "", "", "", intKseihinFl, 0, 0, m_KouseihinFl, 0, 0, 0, m_NeedTanpinFl)
                 usrHin = gusrFK02_Hin
 
                 If (nRec <> 15 Or m_InvalidCdClear) AndAlso (Me.Text.Trim <> usrHin.HIN_CD.Trim) Then
@@ -932,9 +1055,9 @@ Public Class Ctl_GcCdBox
                 If m_TargetMaster = CdBoxMstType.HinBnr1 Then
                     nRec = FK02_Search_HinBnr("1", Me.Text, False)
                 ElseIf m_TargetMaster = CdBoxMstType.HinBnr2 Then
-                    nRec = FK02_Search_HinBnr("2", Me.Text, False)
+                    nRec = FK02_Search_HinBnr("2", Me.Text, False, GetCondText(m_HinBnrCd1Text))
                 ElseIf m_TargetMaster = CdBoxMstType.HinBnr3 Then
-                    nRec = FK02_Search_HinBnr("3", Me.Text, False)
+                    nRec = FK02_Search_HinBnr("3", Me.Text, False, GetCondText(m_HinBnrCd1Text), GetCondText(m_HinBnrCd2Text))
                 ElseIf m_TargetMaster = CdBoxMstType.HinBnr4 Then
                     nRec = FK02_Search_HinBnr("4", Me.Text, False)
                 ElseIf m_TargetMaster = CdBoxMstType.HinBnr5 Then
@@ -1244,6 +1367,25 @@ Public Class Ctl_GcCdBox
                                 SelectAll()
                             End With
                         End If
+                    Case CdBoxMstType.Genba
+                        nRec = FK02_Search_Genba(GetCondText(m_TokskCdText), Me.Text, True, m_SiyoFlg)
+                        If nRec = 0 Then
+                            m_bolSansyoSelected = True
+
+                            usrGenba = gusrFK02_Genba
+                            With usrGenba
+                                If Me.Text <> .GENBA_CD Then bolChangeText = True
+                                Me.Text = .GENBA_CD
+                                m_Rm = .GENBA_RM
+                                m_Nm1 = .GENBA_NM1
+                                m_Nm2 = .GENBA_NM2
+                                If Not m_RmLbl Is Nothing Then m_RmLbl.Text = Trim(.GENBA_RM)
+                                If Not m_Nm1Lbl Is Nothing Then m_Nm1Lbl.Text = Trim(.GENBA_NM1)
+                                If Not m_Nm2Lbl Is Nothing Then m_Nm2Lbl.Text = Trim(.GENBA_NM2)
+                                Modified = bolChangeText
+                                SelectAll()
+                            End With
+                        End If
                     ' Chokuso passes both orgSiyoFlg and sirsk_kbn to the lookup screen.
                     Case CdBoxMstType.Chokuso
                         nRec = FK02_Search_Chokuso("", Me.Text, True, m_SiyoFlg, sirsk_kbn)
@@ -1307,9 +1449,9 @@ Public Class Ctl_GcCdBox
                         ' Only the argument after sirsk_kbn differs between the two calls: 1 when
                         ' m_ZaikoYou is True, 0 otherwise.
                         If m_ZaikoYou = True Then
-                            nRec = FK02_Search_Hin(Me.Text, True, m_SiyoFlg, "", "", sirsk_kbn, 1, 0, 0, m_KouseihinFl, m_KouseihinFLock, m_LotFl, m_LotFlLock)
+                            nRec = FK02_Search_Hin(Me.Text, True, m_SiyoFlg, "", "", sirsk_kbn, 1, 0, 0, m_KouseihinFl, m_KouseihinFLock, m_LotFl, m_LotFlLock, m_NeedTanpinFl)
                         Else
-                            nRec = FK02_Search_Hin(Me.Text, True, m_SiyoFlg, "", "", sirsk_kbn, 0, 0, 0, m_KouseihinFl, m_KouseihinFLock, m_LotFl, m_LotFlLock)
+                            nRec = FK02_Search_Hin(Me.Text, True, m_SiyoFlg, "", "", sirsk_kbn, 0, 0, 0, m_KouseihinFl, m_KouseihinFLock, m_LotFl, m_LotFlLock, m_NeedTanpinFl)
                         End If
                         ' Only a return of 0 fills the item fields and marks a selection. Other
                         ' results leave the box unchanged.
@@ -1498,9 +1640,9 @@ Public Class Ctl_GcCdBox
                         If m_TargetMaster = CdBoxMstType.HinBnr1 Then
                             nRec = FK02_Search_HinBnr("1", Me.Text, True)
                         ElseIf m_TargetMaster = CdBoxMstType.HinBnr2 Then
-                            nRec = FK02_Search_HinBnr("2", Me.Text, True)
+                            nRec = FK02_Search_HinBnr("2", Me.Text, True, GetCondText(m_HinBnrCd1Text))
                         ElseIf m_TargetMaster = CdBoxMstType.HinBnr3 Then
-                            nRec = FK02_Search_HinBnr("3", Me.Text, True)
+                            nRec = FK02_Search_HinBnr("3", Me.Text, True, GetCondText(m_HinBnrCd1Text), GetCondText(m_HinBnrCd2Text))
                         ElseIf m_TargetMaster = CdBoxMstType.HinBnr4 Then
                             nRec = FK02_Search_HinBnr("4", Me.Text, True)
                         ElseIf m_TargetMaster = CdBoxMstType.HinBnr5 Then
@@ -1737,6 +1879,10 @@ Public Class Ctl_GcCdBox
         ''' Kakousyu is the last member, number 30.
         ''' </summary>
         Kakousyu = 30
+        ''' <summary>
+        ''' 現場 (M33_GENBA): looked up with the customer code from orgTokskCdText.
+        ''' </summary>
+        Genba = 31
     End Enum
 
 End Class

@@ -1139,6 +1139,9 @@ Public Module FKDef
         Seibi = 41
         Messon = 51
         SystemUse = 61
+        ' From 072's copy of FKDef (the system-use band 61-91): CLS_M62_HinSyu leaves it out of
+        ' every item-kind list.
+        SystemUse_Jokyaku = 63
         Rent_Ikkatu = 101
         Rent_HigimeIkkatu = 102
         Rent_Higime = 111
@@ -1603,11 +1606,16 @@ Public Module FKDef
         Ari
     End Enum
     ''' <summary>
-    ''' Update is 3 and Delete is 4; 2 is skipped and 0 is unused. Casting 0 or 2 to this type
-    ''' raises no error but gives a value no member names.
+    ''' Update is 3 and Delete is 4. Current (0) marks a live row and BeforeUpdate (2) the image
+    ''' before a change.
     ''' </summary>
     Public Enum genmLogKbn
+        ' Current (0): a row read from the live table, not from a log table (FK03Ken's 確定済み).
+        Current = 0
         Insert = 1
+        ' BeforeUpdate (2): the image before a change, between Insert (1) and Update (3, the image
+        ' after a change); FK03Sir reads the log rows of this kind.
+        BeforeUpdate = 2
         Update = 3
         Delete = 4
     End Enum
@@ -1649,9 +1657,11 @@ Public Module FKDef
         Itibu
     End Enum
     ''' <summary>
-    ''' Numbering starts at 1: Tuki is 2, Nen 3 and EikyuRenban 4. The value 0 names no member.
+    ''' Numbering starts at 1: Tuki is 2, Nen 3 and EikyuRenban 4. The value 0 is Unset.
     ''' </summary>
     Public Enum genmSaibanHou
+        ' Unset (0): no numbering method read yet (FK01_GetSaiban's reset value).
+        Unset = 0
         Nyuryoku = 1
         Tuki
         Nen
@@ -1895,5 +1905,17 @@ Public Module FKDef
         Ippan = 0
         KouseiHin = 1
         SetHin = 2
+        ' Variable (3): a filter value only, for FK02_Search_Hin's PI_KouseihinFL; it leaves out
+        ' the products listed in M59_KOUSEI_HIN_H (構成品除く). No row stores it.
+        Variable = 3
+    End Enum
+    Public Enum genmFindJisyaTasyaFl
+        ''' <summary>
+        ''' Here and in the other genmFind enums, All = -1 adds a choice outside the matching enum.
+        ''' The remaining values equal those of that enum, here genmJisyaTasyaFl.
+        ''' </summary>
+        All = -1
+        Jisya = 0
+        Tasya = 1
     End Enum
 End Module

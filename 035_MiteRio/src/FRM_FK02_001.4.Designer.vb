@@ -105,7 +105,7 @@ Partial Public Class FRM_FK02_001
             End Select
 
             '#-- ﾛｯﾄ処理無しの場合はノーマルだけチェックON
-            If gunyLOT_YOUHI = FKDef.genmLotYouhi.None Then
+            If gunyLOT_YOUHI = FKDef.genmLotYouhi.NotNeed Then
                 chkLotFl_Normal.Checked = True
             End If
 

@@ -114,9 +114,9 @@ Partial Public Class OrderSearchForm
                 'オートカラムサイズ無効
                 .DataAutoSizeColumns = False
                 '列数設定
-                .ColumnCount = colIdx.Sinsei_Check + 1
+                .ColumnCount = colIdx.INPMAN_RM + 1
                 'データソースとの連携を解除
-                For i As Integer = 0 To colIdx.Sinsei_Check
+                For i As Integer = 0 To colIdx.INPMAN_RM
                     ' Each grid column is bound to a data column named after its colIdx member, so
                     ' renaming an enum member breaks the binding. Sinsei_Check must stay the last
                     ' member, because it sets the column count.
@@ -131,12 +131,12 @@ Partial Public Class OrderSearchForm
             SetNrmCtlProperty()
 
             'ショートカットキー設定
-            If SetShortcutsAll(PO_ErrMsg) <> FK01.RTN_OK Then
+            If SetShortcutsAll(PO_ErrMsg) <> Com01Def.C_OK Then
                 Return -255
             End If
 
             '事業区分コンボ設定
-            If FK04.FK04_SetCombo_Jigyou(True, PO_ErrMsg, cboJigyou) < FK01.RTN_OK Then
+            If FK04.FK04_SetCombo_Jigyou(True, PO_ErrMsg, cboJigyou) < Com01Def.C_OK Then
                 Return -255
             End If
 
@@ -151,7 +151,7 @@ Partial Public Class OrderSearchForm
             lblHinBnr6_Title.Text = FK01.gstrHIN_BNR6.Trim
 
             '品種分類コンボ設定（使用可能な分類のみ）
-            If FK04.FK04_SetCombo_HinSyu(True, "4", PO_ErrMsg, cboHinSyu) < FK01.RTN_OK Then
+            If FK04.FK04_SetCombo_HinSyu(True, "4", PO_ErrMsg, cboHinSyu) < Com01Def.C_OK Then
                 Return -255
             End If
 
@@ -168,12 +168,12 @@ Partial Public Class OrderSearchForm
             '絞込１初期化
             InitJoken()
 
-            If DispSetting_By_DenpyoKinou(PO_ErrMsg) <> FK01.RTN_OK Then
+            If DispSetting_By_DenpyoKinou(PO_ErrMsg) <> Com01Def.C_OK Then
                 Return -255
             End If
 
             '2018/10/23 伝票種類分列追加のため非表示に変更
-            spd1_Main.Columns(colIdx.DENPYO).Visible = False
+            spd1_Main.Columns(colIdx.DENPYO_KIN).Visible = False
 
             'logDATA列
             If m_InitialCond.Default_LogData = 0 Then
@@ -182,14 +182,14 @@ Partial Public Class OrderSearchForm
                     .Enabled = False
                     .Visible = False
                 End With
-                spd1_Main.Columns(colIdx.LOGDATA).Visible = False
+                spd1_Main.Columns(colIdx.LOG_FL_Dsp).Visible = False
             Else
                 lblLogData_Title.Visible = True
                 With pnlLogData
                     .Enabled = True
                     .Visible = True
                 End With
-                spd1_Main.Columns(colIdx.LOGDATA).Visible = True
+                spd1_Main.Columns(colIdx.LOG_FL_Dsp).Visible = True
             End If
 
             ' The bulk select and deselect buttons only apply when several rows can be selected.
@@ -215,7 +215,7 @@ Partial Public Class OrderSearchForm
             '下部メッセージ表示ラベル初期化
             lblSrsrchTop.Text = ""
 
-            MyInitialize = FK01.RTN_OK
+            MyInitialize = Com01Def.C_OK
         Catch ex As Exception
             Dim st As System.Diagnostics.StackFrame = (New System.Diagnostics.StackTrace()).GetFrame(0)
             PO_ErrMsg = ex.Message + vbNewLine + vbNewLine +
@@ -241,7 +241,7 @@ Partial Public Class OrderSearchForm
             RestoreColWidth()
 
             '絞込2Paneleのサイズ調整
-            If ShrinkJoken2Panel(psMsg) <> FK01.RTN_OK Then
+            If ShrinkJoken2Panel(psMsg) <> Com01Def.C_OK Then
                 MessageBox.Show(psMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
 
@@ -250,7 +250,7 @@ Partial Public Class OrderSearchForm
             DispJoken2(m_IsDispJoken2)
 
             'Windows状態の設定
-            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, "WindowState", psData) = FK01.RTN_OK AndAlso IsNumeric(psData) = True Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, "WindowState", psData) = Com01Def.C_OK AndAlso IsNumeric(psData) = True Then
                 ' A window saved as minimized is not restored minimized. It is placed at the top
                 ' right instead, so it cannot reopen invisible.
                 Select Case CType(psData, FormWindowState)
@@ -262,16 +262,16 @@ Partial Public Class OrderSearchForm
                     Case Else
                         ' The position is applied only in the normal state. Each value is read
                         ' separately, so a missing or non-numeric entry keeps the designer value.
-                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenLeft", psData) = FK01.RTN_OK AndAlso IsNumeric(psData) = True Then
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenLeft", psData) = Com01Def.C_OK AndAlso IsNumeric(psData) = True Then
                             Me.Left = CType(psData, Integer)
                         End If
-                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenTop", psData) = FK01.RTN_OK AndAlso IsNumeric(psData) = True Then
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenTop", psData) = Com01Def.C_OK AndAlso IsNumeric(psData) = True Then
                             Me.Top = CType(psData, Integer)
                         End If
-                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenWidth", psData) = FK01.RTN_OK AndAlso IsNumeric(psData) = True Then
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenWidth", psData) = Com01Def.C_OK AndAlso IsNumeric(psData) = True Then
                             Me.Width = CType(psData, Integer)
                         End If
-                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenHeight", psData) = FK01.RTN_OK AndAlso IsNumeric(psData) = True Then
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenHeight", psData) = Com01Def.C_OK AndAlso IsNumeric(psData) = True Then
                             Me.Height = CType(psData, Integer)
                         End If
                 End Select
@@ -472,7 +472,7 @@ Partial Public Class OrderSearchForm
             cboHinSyu.KeyDown
 
         ' While the list is dropped down, keys keep their normal list behaviour.
-        If ControlDefs.GetCustomControlIsDroppedDown(sender) = True Then
+        If CtlDef.GetCustomControlIsDroppedDown(sender) = True Then
             Return
         End If
 
@@ -514,7 +514,7 @@ Partial Public Class OrderSearchForm
     Private Sub radCheckMk_KeyDown(sender As Object, e As KeyEventArgs) Handles radCheckMk_Off.KeyDown,
         radCheckMk_On.KeyDown, radCheckMk_Any.KeyDown  'KEY
 
-        If ControlDefs.GetCustomControlIsDroppedDown(sender) = True Then
+        If CtlDef.GetCustomControlIsDroppedDown(sender) = True Then
             Return
         End If
 

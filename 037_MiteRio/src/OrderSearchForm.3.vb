@@ -145,11 +145,11 @@ Partial Public Class OrderSearchForm
 
             ' The three check-mark radio buttons are set up one by one first. Their names are then
             ' passed to the form-wide call below.
-            ControlDefs.SetShortcuts_Control(radCheckMk_Any, GcShortcut1, Nothing, False)
-            ControlDefs.SetShortcuts_Control(radCheckMk_On, GcShortcut1, Nothing, False)
-            ControlDefs.SetShortcuts_Control(radCheckMk_Off, GcShortcut1, Nothing, False)
+            CtlDef.SetShortcuts_Control(radCheckMk_Any, GcShortcut1, Nothing, False)
+            CtlDef.SetShortcuts_Control(radCheckMk_On, GcShortcut1, Nothing, False)
+            CtlDef.SetShortcuts_Control(radCheckMk_Off, GcShortcut1, Nothing, False)
 
-            ControlDefs.SetShortcuts(Me, GcShortcut1, objLst.ToArray, True)
+            CtlDef.SetShortcuts(Me, GcShortcut1, objLst.ToArray, True)
 
             SetShortcutsAll = 0
 

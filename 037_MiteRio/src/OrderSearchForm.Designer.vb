@@ -944,7 +944,7 @@ Partial Class OrderSearchForm
         Me.txtHinBnrCd6.orgNeedValidCheck = True
         Me.txtHinBnrCd6.orgNeedZaikoYou = False
         Me.txtHinBnrCd6.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
-        Me.txtHinBnrCd6.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.ProductClass6
+        Me.txtHinBnrCd6.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.HinBnr6
         Me.txtHinBnrCd6.Size = New System.Drawing.Size(54, 19)
         Me.txtHinBnrCd6.TabIndex = 94
         Me.txtHinBnrCd6.Text = "XXXX"
@@ -977,7 +977,7 @@ Partial Class OrderSearchForm
         Me.txtHinBnrCd4.orgNeedValidCheck = True
         Me.txtHinBnrCd4.orgNeedZaikoYou = False
         Me.txtHinBnrCd4.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
-        Me.txtHinBnrCd4.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.ProductClass4
+        Me.txtHinBnrCd4.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.HinBnr4
         Me.txtHinBnrCd4.Size = New System.Drawing.Size(54, 19)
         Me.txtHinBnrCd4.TabIndex = 88
         Me.txtHinBnrCd4.Text = "XXXX"
@@ -1062,7 +1062,7 @@ Partial Class OrderSearchForm
         Me.txtHinBnrCd5.orgNeedValidCheck = True
         Me.txtHinBnrCd5.orgNeedZaikoYou = False
         Me.txtHinBnrCd5.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
-        Me.txtHinBnrCd5.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.ProductClass5
+        Me.txtHinBnrCd5.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.HinBnr5
         Me.txtHinBnrCd5.Size = New System.Drawing.Size(54, 19)
         Me.txtHinBnrCd5.TabIndex = 91
         Me.txtHinBnrCd5.Text = "XXXX"
@@ -1138,7 +1138,7 @@ Partial Class OrderSearchForm
         Me.txtHinBnrCd3.orgNeedValidCheck = True
         Me.txtHinBnrCd3.orgNeedZaikoYou = False
         Me.txtHinBnrCd3.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
-        Me.txtHinBnrCd3.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.ProductClass3
+        Me.txtHinBnrCd3.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.HinBnr3
         Me.txtHinBnrCd3.Size = New System.Drawing.Size(54, 19)
         Me.txtHinBnrCd3.TabIndex = 85
         Me.txtHinBnrCd3.Text = "XXXX"
@@ -1171,7 +1171,7 @@ Partial Class OrderSearchForm
         Me.txtHinBnrCd1.orgNeedValidCheck = True
         Me.txtHinBnrCd1.orgNeedZaikoYou = False
         Me.txtHinBnrCd1.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
-        Me.txtHinBnrCd1.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.ProductClass1
+        Me.txtHinBnrCd1.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.HinBnr1
         Me.txtHinBnrCd1.Size = New System.Drawing.Size(54, 19)
         Me.txtHinBnrCd1.TabIndex = 79
         Me.txtHinBnrCd1.Text = "XXXX"
@@ -1256,7 +1256,7 @@ Partial Class OrderSearchForm
         Me.txtHinBnrCd2.orgNeedValidCheck = True
         Me.txtHinBnrCd2.orgNeedZaikoYou = False
         Me.txtHinBnrCd2.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
-        Me.txtHinBnrCd2.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.ProductClass2
+        Me.txtHinBnrCd2.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.HinBnr2
         Me.txtHinBnrCd2.Size = New System.Drawing.Size(54, 19)
         Me.txtHinBnrCd2.TabIndex = 82
         Me.txtHinBnrCd2.Text = "XXXX"
@@ -1842,7 +1842,7 @@ Partial Class OrderSearchForm
         Me.txtHinCd.orgNeedValidCheck = True
         Me.txtHinCd.orgNeedZaikoYou = False
         Me.txtHinCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
-        Me.txtHinCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Product
+        Me.txtHinCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Hin
         Me.txtHinCd.Size = New System.Drawing.Size(160, 19)
         Me.txtHinCd.TabIndex = 76
         Me.txtHinCd.Text = "XXXXQXXXXQXXXXQXXXXQ"
@@ -2156,7 +2156,7 @@ Partial Class OrderSearchForm
         Me.txtNounyuCd.orgNeedValidCheck = True
         Me.txtNounyuCd.orgNeedZaikoYou = False
         Me.txtNounyuCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
-        Me.txtNounyuCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.DeliveryDestination
+        Me.txtNounyuCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Nounyu
         Me.txtNounyuCd.Size = New System.Drawing.Size(125, 19)
         Me.txtNounyuCd.TabIndex = 57
         Me.txtNounyuCd.Text = "XXXXQXXXXQXXXX"

@@ -163,7 +163,7 @@ Partial Public Class SlipSearchForm
                 End If
 
                 'ロットログ表示設定パネル
-                If m_InitialCond.Default_LogData = SlipLookup.enmLogDataFlg.Hide Then
+                If m_InitialCond.Default_LogData = SlipLookup.genmFK03NskInitialCond_LogData.OutOfUse Then
                     lblLogData_Title.Visible = False
                     With pnlLogData '該当項目を編集不能
                         .Enabled = False

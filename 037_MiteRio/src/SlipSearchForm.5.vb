@@ -45,7 +45,7 @@ Partial Public Class SlipSearchForm
         Try
             Dim datarow As DataRow
             ' Cleared first so that an early return leaves an empty list and IsSelected unchanged.
-            SlipLookup.m_SansyoInfo.SelLst.Clear()
+            SlipLookup.m_SansyoInfo.SelectedRecords.Clear()
             If m_InitialCond.CanMultiSelect Then
                 If m_ds Is Nothing OrElse m_ds.Tables.Count = 0 OrElse _
                         m_ds.Tables(0).Rows.Count = 0 OrElse spd1_Main.SelectionCount = 0 Then
@@ -57,7 +57,7 @@ Partial Public Class SlipSearchForm
                             For idx As Integer = .Row To .Row + .RowCount - 1
                                 datarow = m_ds.Tables(0).Rows(idx)
                                 SlipLookup.SetToStruct(datarow, uSelected)
-                                SlipLookup.m_SansyoInfo.SelLst.Add(uSelected)
+                                SlipLookup.m_SansyoInfo.SelectedRecords.Add(uSelected)
                             Next
                         End With
                     Next
@@ -69,11 +69,11 @@ Partial Public Class SlipSearchForm
                 Else
                     datarow = m_ds.Tables(0).Rows(spd1_Main.ActiveRowIndex)
                     SlipLookup.SetToStruct(datarow, uSelected)
-                    SlipLookup.m_SansyoInfo.SelLst.Add(uSelected)
+                    SlipLookup.m_SansyoInfo.SelectedRecords.Add(uSelected)
                 End If
             End If
             '０件の場合、すぐ次に表示される画面では表示行が無いというエラーメッセージが表示されてしまう
-            If SlipLookup.m_SansyoInfo.SelLst.Count > 0 Then
+            If SlipLookup.m_SansyoInfo.SelectedRecords.Count > 0 Then
                 SlipLookup.m_SansyoInfo.IsSelected = True
                 Me.Close()
             End If

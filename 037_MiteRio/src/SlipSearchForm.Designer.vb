@@ -871,7 +871,7 @@ Partial Class SlipSearchForm
         Me.txtHinBnrCd6.orgNeedValidCheck = True
         Me.txtHinBnrCd6.orgNeedZaikoYou = False
         Me.txtHinBnrCd6.orgSiyoFlg = MiteRio.FK02.FK02Siyokbn.SiyoAll
-        Me.txtHinBnrCd6.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.ProductClass6
+        Me.txtHinBnrCd6.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.HinBnr6
         Me.txtHinBnrCd6.Size = New System.Drawing.Size(54, 19)
         Me.txtHinBnrCd6.TabIndex = 94
         Me.txtHinBnrCd6.Text = "XXXX"
@@ -904,7 +904,7 @@ Partial Class SlipSearchForm
         Me.txtHinBnrCd4.orgNeedValidCheck = True
         Me.txtHinBnrCd4.orgNeedZaikoYou = False
         Me.txtHinBnrCd4.orgSiyoFlg = MiteRio.FK02.FK02Siyokbn.SiyoAll
-        Me.txtHinBnrCd4.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.ProductClass4
+        Me.txtHinBnrCd4.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.HinBnr4
         Me.txtHinBnrCd4.Size = New System.Drawing.Size(54, 19)
         Me.txtHinBnrCd4.TabIndex = 88
         Me.txtHinBnrCd4.Text = "XXXX"
@@ -989,7 +989,7 @@ Partial Class SlipSearchForm
         Me.txtHinBnrCd5.orgNeedValidCheck = True
         Me.txtHinBnrCd5.orgNeedZaikoYou = False
         Me.txtHinBnrCd5.orgSiyoFlg = MiteRio.FK02.FK02Siyokbn.SiyoAll
-        Me.txtHinBnrCd5.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.ProductClass5
+        Me.txtHinBnrCd5.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.HinBnr5
         Me.txtHinBnrCd5.Size = New System.Drawing.Size(54, 19)
         Me.txtHinBnrCd5.TabIndex = 91
         Me.txtHinBnrCd5.Text = "XXXX"
@@ -1065,7 +1065,7 @@ Partial Class SlipSearchForm
         Me.txtHinBnrCd3.orgNeedValidCheck = True
         Me.txtHinBnrCd3.orgNeedZaikoYou = False
         Me.txtHinBnrCd3.orgSiyoFlg = MiteRio.FK02.FK02Siyokbn.SiyoAll
-        Me.txtHinBnrCd3.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.ProductClass3
+        Me.txtHinBnrCd3.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.HinBnr3
         Me.txtHinBnrCd3.Size = New System.Drawing.Size(54, 19)
         Me.txtHinBnrCd3.TabIndex = 85
         Me.txtHinBnrCd3.Text = "XXXX"
@@ -1098,7 +1098,7 @@ Partial Class SlipSearchForm
         Me.txtHinBnrCd1.orgNeedValidCheck = True
         Me.txtHinBnrCd1.orgNeedZaikoYou = False
         Me.txtHinBnrCd1.orgSiyoFlg = MiteRio.FK02.FK02Siyokbn.SiyoAll
-        Me.txtHinBnrCd1.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.ProductClass1
+        Me.txtHinBnrCd1.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.HinBnr1
         Me.txtHinBnrCd1.Size = New System.Drawing.Size(54, 19)
         Me.txtHinBnrCd1.TabIndex = 79
         Me.txtHinBnrCd1.Text = "XXXX"
@@ -1183,7 +1183,7 @@ Partial Class SlipSearchForm
         Me.txtHinBnrCd2.orgNeedValidCheck = True
         Me.txtHinBnrCd2.orgNeedZaikoYou = False
         Me.txtHinBnrCd2.orgSiyoFlg = MiteRio.FK02.FK02Siyokbn.SiyoAll
-        Me.txtHinBnrCd2.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.ProductClass2
+        Me.txtHinBnrCd2.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.HinBnr2
         Me.txtHinBnrCd2.Size = New System.Drawing.Size(54, 19)
         Me.txtHinBnrCd2.TabIndex = 82
         Me.txtHinBnrCd2.Text = "XXXX"
@@ -1621,7 +1621,7 @@ Partial Class SlipSearchForm
         Me.txtHinCd.orgNeedValidCheck = True
         Me.txtHinCd.orgNeedZaikoYou = False
         Me.txtHinCd.orgSiyoFlg = MiteRio.FK02.FK02Siyokbn.SiyoAll
-        Me.txtHinCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Product
+        Me.txtHinCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Hin
         Me.txtHinCd.Size = New System.Drawing.Size(160, 19)
         Me.txtHinCd.TabIndex = 1
         Me.txtHinCd.Text = "XXXXQXXXXQXXXXQXXXXQ"

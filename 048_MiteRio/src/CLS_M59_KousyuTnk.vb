@@ -32,7 +32,7 @@ Public Class CLS_M59_KousyuTnk
         Dim com01Ret As Com01Def.Com01Err
         Dim SQLtxt As String
 
-        GetKousyuTnk = C_ERROR
+        GetKousyuTnk = C_ERR
 
         Try
             PO_ErrMsg = ""
@@ -61,7 +61,7 @@ Public Class CLS_M59_KousyuTnk
 
             If com01Ret = Com01Def.Com01Err.Inv Then
                 '該当データ無し
-                GetKousyuTnk = C_NO_DATA
+                GetKousyuTnk = C_ERR_NODATA
                 Exit Function
             End If
 
@@ -248,7 +248,7 @@ Public Class CLS_M59_KousyuTnk
 
         TmpTnk = New gtypKousyuTnk
 
-        GetKousyuTnk = C_ERROR
+        GetKousyuTnk = C_ERR
 
         Try
             PO_ErrMsg = ""
@@ -279,7 +279,7 @@ Public Class CLS_M59_KousyuTnk
 
             If com01Ret = Com01Def.Com01Err.Inv Then
                 '該当データ無し
-                GetKousyuTnk = C_NO_DATA
+                GetKousyuTnk = C_ERR_NODATA
 
                 SourceDs.Dispose()
                 SourceDs = Nothing
@@ -335,7 +335,7 @@ Public Class CLS_M59_KousyuTnk
         Dim SQLtxt As String
         Dim SourceDs As DataSet = Nothing
 
-        GetOneKousyuTnk = C_ERROR
+        GetOneKousyuTnk = C_ERR
 
         Try
             PO_ErrMsg = ""
@@ -379,7 +379,7 @@ Public Class CLS_M59_KousyuTnk
 
             '該当データなしの場合
             If com01Ret = Com01Def.Com01Err.Inv Then
-                GetOneKousyuTnk = C_NO_DATA
+                GetOneKousyuTnk = C_ERR_NODATA
                 SourceDs.Dispose()
                 SourceDs = Nothing
                 Exit Function
@@ -428,7 +428,7 @@ Public Class CLS_M59_KousyuTnk
 
         Dim sb As New System.Text.StringBuilder 'SQL文の作成に使用
 
-        FncInsert = C_ERROR                     '終了ステータス
+        FncInsert = C_ERR                     '終了ステータス
 
         Try
 
@@ -579,7 +579,7 @@ INSERT_PROC_END:
         Dim iRet As Integer                     'メソッドの戻り値を取得する変数
         Dim lErr_No As Integer                  'ロック処理の戻り値
 
-        FncUpdate = C_ERROR                     '終了ステータス
+        FncUpdate = C_ERR                     '終了ステータス
 
         Try
 
@@ -721,7 +721,7 @@ FncUpdate_PROC_END:
         Dim sb As New System.Text.StringBuilder 'SQL文の作成に使用
         Dim lErr_No As Integer                  'ロック処理の戻り値
 
-        FncDelete = C_ERROR                     '終了ステータス
+        FncDelete = C_ERR                     '終了ステータス
 
         Try
 
@@ -829,7 +829,7 @@ FncDelete_PROC_END:
         Dim sb As New System.Text.StringBuilder 'SQL文の作成に使用
         Dim DsLock As DataSet = Nothing
 
-        FncLockMyRec = C_ERROR
+        FncLockMyRec = C_ERR
 
         Try
             PO_ErrMsg = ""
@@ -1028,7 +1028,7 @@ Lock_PROC_END:
         Dim iTransCtlFlg As Boolean = False     'トランザクション制御フラグ
         Dim sb As New System.Text.StringBuilder
 
-        FncDeleteAll = C_ERROR
+        FncDeleteAll = C_ERR
 
         Dim LeftZeroList As New List(Of gtypKousyuTnk)
         Dim TmpLeftZerotnk As New gtypKousyuTnk

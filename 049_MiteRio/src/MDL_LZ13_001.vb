@@ -283,7 +283,7 @@ Module MDL_LZ13_001
                 End If
             Next
 
-            GetDataLotNo = RTN_OK
+            GetDataLotNo = Com01Def.C_OK
         Catch ex As Exception
 
             ' Frame 0 is the current method, so the message names this module and this function.
@@ -448,7 +448,7 @@ Module MDL_LZ13_001
                 End If
             Next
 
-            GetData = RTN_OK
+            GetData = Com01Def.C_OK
 
         Catch ex As Exception
 
@@ -495,14 +495,14 @@ Module MDL_LZ13_001
             End If
 
             '実在庫作成
-            If InsertJituZaiko(PO_ErrMsg) <> RTN_OK Then Exit Try
+            If InsertJituZaiko(PO_ErrMsg) <> Com01Def.C_OK Then Exit Try
             ' In lot order, no available rows are written, so the work table holds DATA_FL 0 rows
             ' only. GetDataLotNo reads no YUKO columns.
             If m_Joken.Tyohyo = TyohyoSyu.SunPouJun Then    'LOT順の場合は残数を含まない
-                If InsertYukoZaiko(PO_ErrMsg) <> RTN_OK Then Exit Try
+                If InsertYukoZaiko(PO_ErrMsg) <> Com01Def.C_OK Then Exit Try
             End If
 
-            FncMakeWk = RTN_OK
+            FncMakeWk = Com01Def.C_OK
 
         Catch ex As Exception
 
@@ -786,12 +786,12 @@ Module MDL_LZ13_001
 
                 strSQL.AppendLine("ORDER BY AA.KAISYA_CD,AA.SOUKO_CD,AA.HIN_CD,AA.LOT_NO,AA.LOT_RENBAN")
             End If
-            If gcnnMain.RunSql(strSQL.ToString, 0) <> RTN_OK Then    '戻り値０:更新成功
+            If gcnnMain.RunSql(strSQL.ToString, 0) <> Com01Def.C_OK Then    '戻り値０:更新成功
                 PO_ErrMsg = "ワークテーブルの作成に失敗しました（実在庫ﾃﾞｰﾀ）"
                 Exit Try
             End If
 
-            InsertJituZaiko = RTN_OK
+            InsertJituZaiko = Com01Def.C_OK
 
         Catch ex As Exception
 
@@ -1778,12 +1778,12 @@ Module MDL_LZ13_001
             strSQL.AppendLine(" A.KAISYA_CD,A.SOUKO_CD,M50.SOUKO_RM, M50.JIGYOU_CD,A.HIN_CD,M52.HIN_NM, A.SUNPOU_1, A.SUNPOU_2, A.SUNPOU_3, A.SUNPOU_4, ")
             strSQL.AppendLine(" M52.SUNPOU_4,M52.HIN_KBN1,M52.HIN_KBN2,M52.HIN_KBN3,M52.HIN_KBN4,M52.HIN_KBN5,M52.LOT_FL ")
 
-            If gcnnMain.RunSql(strSQL.ToString, 0) <> RTN_OK Then    '戻り値０:更新成功
+            If gcnnMain.RunSql(strSQL.ToString, 0) <> Com01Def.C_OK Then    '戻り値０:更新成功
                 PO_ErrMsg = "ワークテーブルの作成に失敗しました(有効在庫)"
                 Exit Try
             End If
 
-            InsertYukoZaiko = RTN_OK
+            InsertYukoZaiko = Com01Def.C_OK
 
         Catch ex As Exception
 
@@ -1824,7 +1824,7 @@ Module MDL_LZ13_001
             ' A NULL DATA_NO makes CInt raise, which is handled by the same Catch. On any error,
             ' PO_DenBnrCd and PO_DataNo keep their old values.
             PO_DataNo = CInt(dts.Tables(0).Rows(0)("DATA_NO"))
-            GetLotInDenpyo = RTN_OK
+            GetLotInDenpyo = Com01Def.C_OK
         Catch ex As Exception
 
             Dim st As StackFrame = New StackTrace().GetFrame(0)

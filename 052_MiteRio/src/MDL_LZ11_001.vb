@@ -456,7 +456,7 @@ Module MDL_LZ11_001
         StrSql.AppendLine(" FROM R31_SOUKO_HIN AS R31 ")
         StrSql.AppendLine(" WHERE  ")
         StrSql.AppendLine(" R31.DEN_YMD <= '" & EscapeSqlStr(m_Joken.KijunYmd) & "' AND ")
-        StrSql.AppendLine(" R31.DENKU_CD IN('" & FK01.C_DENKU_TYPE_110 & "','" & FK01.C_DENKU_TYPE_120 & "') AND ")
+        StrSql.AppendLine(" R31.DENKU_CD IN('" & FK01.GC_SIR_DENKU_K_SIR & "','" & FK01.GC_SIR_DENKU_G_SIR & "') AND ")
         StrSql.AppendLine(SubMakeSql_Joken(SetWhereHeder))
         StrSql.AppendLine(" R31.KAISYA_CD='" & FK01.gstrKaiCd & "' ")
         StrSql.AppendLine(" GROUP BY  ")
@@ -464,7 +464,7 @@ Module MDL_LZ11_001
         StrSql.AppendLine(" )  AS M1 ON ")
         ' The DENKU_CD, date and company tests are repeated at each level. Joining on HIN_CD plus
         ' date or DATA_NO alone would also pull in rows outside those limits.
-        StrSql.AppendLine(" R31.DENKU_CD IN('" & FK01.C_DENKU_TYPE_110 & "','" & FK01.C_DENKU_TYPE_120 & "') AND ")
+        StrSql.AppendLine(" R31.DENKU_CD IN('" & FK01.GC_SIR_DENKU_K_SIR & "','" & FK01.GC_SIR_DENKU_G_SIR & "') AND ")
         StrSql.AppendLine(" M1.HIN_CD=R31.HIN_CD AND ")
         StrSql.AppendLine(" M1.MAX_DEN_YMD = R31.DEN_YMD AND  ")
         StrSql.AppendLine(" R31.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
@@ -474,7 +474,7 @@ Module MDL_LZ11_001
         StrSql.AppendLine(" GROUP BY  ")
         StrSql.AppendLine(" R31.HIN_CD,M1.MAX_DEN_YMD ")
         StrSql.AppendLine(" ) AS M2 ON  ")
-        StrSql.AppendLine(" R31.DENKU_CD IN ('" & FK01.C_DENKU_TYPE_110 & "','" & FK01.C_DENKU_TYPE_120 & "') AND  ")
+        StrSql.AppendLine(" R31.DENKU_CD IN ('" & FK01.GC_SIR_DENKU_K_SIR & "','" & FK01.GC_SIR_DENKU_G_SIR & "') AND  ")
         StrSql.AppendLine(" M2.HIN_CD = R31.HIN_CD AND ")
         StrSql.AppendLine(" M2.MAX_DATA_NO = R31.DATA_NO AND ")
         StrSql.AppendLine(" R31.KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
@@ -488,7 +488,7 @@ Module MDL_LZ11_001
         StrSql.AppendLine(" D31.DATA_NO = LT.MAX_DATA_NO AND ")
         StrSql.AppendLine(" D31.KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
         StrSql.AppendLine(" INNER JOIN R31_SOUKO_HIN AS R31 ON ")
-        StrSql.AppendLine(" R31.DENKU_CD IN ('" & FK01.C_DENKU_TYPE_110 & "','" & FK01.C_DENKU_TYPE_120 & "') AND ")
+        StrSql.AppendLine(" R31.DENKU_CD IN ('" & FK01.GC_SIR_DENKU_K_SIR & "','" & FK01.GC_SIR_DENKU_G_SIR & "') AND ")
         StrSql.AppendLine(" R31.DATA_NO=LT.MAX_DATA_NO AND ")
         StrSql.AppendLine(" R31.SIR_LINE_NO=LT.MAX_LINE_NO AND ")
         StrSql.AppendLine(" R31.KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
@@ -663,7 +663,7 @@ Module MDL_LZ11_001
         ' Rounding is done per row before summing. For example, SUR 3 at LOT_SUR_GENTANKA 150.4
         ' adds ROUND(451.2,0) = 451. Rows whose G_TANKA_KBN is not C_G_TANKA_KBN_P are priced on
         ' JUR with LOT_JUR_GENTANKA.
-        StrSql.AppendLine(" SUM(CASE R31.G_TANKA_KBN WHEN '" & FK01.C_G_TANKA_KBN_P & "' THEN ROUND(R31.SUR * R33.LOT_SUR_GENTANKA,0) ELSE ROUND(R31.JUR * R33.LOT_JUR_GENTANKA,0) END)  AS ZEIOFF, ")
+        StrSql.AppendLine(" SUM(CASE R31.G_TANKA_KBN WHEN '" & FK01.GC_TANKA_KBN_SUR & "' THEN ROUND(R31.SUR * R33.LOT_SUR_GENTANKA,0) ELSE ROUND(R31.JUR * R33.LOT_JUR_GENTANKA,0) END)  AS ZEIOFF, ")
         StrSql.AppendLine(" R31.G_TANKA_KBN, ")
 
         StrSql.AppendLine(" 0 AS MONTH_AVG_SUR_TNK, ")

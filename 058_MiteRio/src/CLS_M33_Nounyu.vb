@@ -49,7 +49,7 @@ Public Class CLS_M33_Nounyu
         Dim reccnt As Integer
         Dim RtnCode As Com01Def.Com01Err
         Dim dataBuff As gtypNounyu = Nothing
-        Dim rtn As Integer = C_ERROR
+        Dim rtn As Integer = C_ERR
 
         Try
             PO_ErrMsg = ""
@@ -156,7 +156,7 @@ Public Class CLS_M33_Nounyu
 
         Dim strSql As String = ""
         Dim RtnCode As Com01Def.Com01Err
-        Dim rtn As Integer = C_ERROR
+        Dim rtn As Integer = C_ERR
 
         Try
             PO_ErrMsg = ""
@@ -351,7 +351,7 @@ Public Class CLS_M33_Nounyu
         Dim strSql As String = ""
         Dim RS As DataSet = Nothing
         Dim RtnCode As Com01Def.Com01Err
-        Dim rtn As Integer = C_ERROR
+        Dim rtn As Integer = C_ERR
 
         Try
             PO_ErrMsg = ""
@@ -427,7 +427,7 @@ Public Class CLS_M33_Nounyu
         Dim RtnCode As Com01Def.Com01Err    ' 処理結果
         Dim bTrn As Boolean = False
         Dim strSql As String
-        Dim rtn As Integer = C_ERROR
+        Dim rtn As Integer = C_ERR
 
         Try
             PO_ErrMsg = ""
@@ -574,7 +574,7 @@ Public Class CLS_M33_Nounyu
         Dim bTrn As Boolean = False
         Dim update_cnt As Integer
         Dim lockRtn As Integer
-        Dim rtn As Integer = C_ERROR
+        Dim rtn As Integer = C_ERR
 
         Try
             PO_ErrMsg = ""
@@ -701,7 +701,7 @@ Public Class CLS_M33_Nounyu
         Dim RtnCode As Com01Def.Com01Err    ' 処理結果
         Dim bTrn As Boolean = False
         Dim subRtn As Integer
-        Dim rtn As Integer = C_ERROR
+        Dim rtn As Integer = C_ERR
 
         Try
             PO_ErrMsg = ""
@@ -805,7 +805,7 @@ Public Class CLS_M33_Nounyu
 
         Dim strSql As String = ""   'SQL文
         Dim RS As DataSet = Nothing       ' RecordSet
-        Dim rtn As Integer = C_ERROR
+        Dim rtn As Integer = C_ERR
         Dim RtnCode As Com01Def.Com01Err
 
         Try
@@ -884,7 +884,7 @@ Public Class CLS_M33_Nounyu
         Dim RS As DataSet = Nothing       ' RecordSet
         Dim pos As Integer
         Dim TableNm, TblItmNm, KeyItmNm As String
-        Dim rtn As Integer = C_ERROR
+        Dim rtn As Integer = C_ERR
         Dim RtnCode As Com01Def.Com01Err
 
         Try
@@ -957,7 +957,7 @@ Public Class CLS_M33_Nounyu
         Dim sSql As String
         Dim sTable As String
         Dim sTableName As String
-        Dim rc As Integer = C_ERROR
+        Dim rc As Integer = C_ERR
 
         Try
             PO_ErrMsg = ""

@@ -418,4 +418,241 @@ Partial Public Class CLS_D31_Sir
         Return Replace(value, "'", "''")
     End Function
 
+    '----DR31_SIR_HD_LOG / DR32_SIR_BD_LOG / D36_SIR_KESI-----
+    ''' <summary>
+    ''' 仕入データヘッダ(D31_SIR_HD)の1伝票を仕入履歴データヘッダ(DR31_SIR_HD_LOG)へ写す。
+    ''' </summary>
+    ''' <param name="PI_KaisyaCd">会社コード</param>
+    ''' <param name="PI_DataNo">データNo</param>
+    ''' <param name="PI_LogKbn">ログ区分</param>
+    ''' <param name="PI_MntYmd">処理日時</param>
+    ''' <param name="PO_ErrMsg">エラーメッセージ</param>
+    ''' <returns>0:正常終了 -255:異常終了</returns>
+    Public Function Insert_DR31_SIR_HD_LOG(ByVal PI_KaisyaCd As String, ByVal PI_DataNo As Integer, ByVal PI_LogKbn As FKDef.genmLogKbn, _
+                                  ByVal PI_MntYmd As String, ByRef PO_ErrMsg As String) As Integer
+
+        ' Copies the header row as it stands now, with LOG_FL = PI_LogKbn and MNT_YMD/CHG_YMD = PI_MntYmd (the same rules as CLS_D21_Htu.Insert_DR21_HTU_HD_LOG).
+        Insert_DR31_SIR_HD_LOG = -255
+
+        Dim strSQL As New StringBuilder()
+        Dim Err As Com01Def.Com01Err
+
+        Try
+            PO_ErrMsg = ""
+
+            ' The INSERT column list and the SELECT list are matched by position.
+            strSQL.Append("INSERT INTO DR31_SIR_HD_LOG ")
+            strSQL.Append("(")
+            strSQL.Append(" KAISYA_CD, DATA_NO, SETL_YMD, MON_SIMYMD, DEN_YMD, HAIT_YMD,")
+            strSQL.Append(" TIKU_CD, DEN_NO, SIHSK_CD, SIRSK_CD, SIRSK_NM1, SIRSK_NM2,")
+            strSQL.Append(" GOTANTOU, GENKAKE_FL, KAKOU_FL, TAX_PROC_FL, JDATA_NO, JYU_NO,")
+            strSQL.Append(" HDATA_NO, HTU_NO, UDATA_NO, TAN_CD, BUKA_CD, JIGYOU_CD,")
+            strSQL.Append(" PROJ_CD, KENMEI, CHOKUSO_CD, CHOKUSO_NM1, CHOKUSO_NM2, POST_NO,")
+            strSQL.Append(" ADR1, ADR2, TELNO, SIME_YMD, KEIJO_FL, TEKI_CD,")
+            strSQL.Append(" TEKI_NM1, TEKI_NM2, MEMO, FILE_PATH, CHECK_FL, DEN_FL,")
+            strSQL.Append(" TENSO_FL, SIH_FL, IMPORT_FL, TOTAL_KIN, LINE_CNT, LOG_FL,")
+            strSQL.Append(" TRK_YMD, MNT_YMD, CHG_YMD, INPMAN, CNTER, MNT_PC_NM,")
+            strSQL.Append(" MNT_PG_ID")
+            strSQL.AppendLine(") ")
+            strSQL.AppendLine("SELECT ")
+            strSQL.AppendLine(" SH.KAISYA_CD, SH.DATA_NO, SH.SETL_YMD, SH.MON_SIMYMD, SH.DEN_YMD, SH.HAIT_YMD,")
+            strSQL.AppendLine(" SH.TIKU_CD, SH.DEN_NO, SH.SIHSK_CD, SH.SIRSK_CD, SH.SIRSK_NM1, SH.SIRSK_NM2,")
+            strSQL.AppendLine(" SH.GOTANTOU, SH.GENKAKE_FL, SH.KAKOU_FL, SH.TAX_PROC_FL, SH.JDATA_NO, SH.JYU_NO,")
+            strSQL.AppendLine(" SH.HDATA_NO, SH.HTU_NO, SH.UDATA_NO, SH.TAN_CD, SH.BUKA_CD, SH.JIGYOU_CD,")
+            strSQL.AppendLine(" SH.PROJ_CD, SH.KENMEI, SH.CHOKUSO_CD, SH.CHOKUSO_NM1, SH.CHOKUSO_NM2, SH.POST_NO,")
+            strSQL.AppendLine(" SH.ADR1, SH.ADR2, SH.TELNO, SH.SIME_YMD, SH.KEIJO_FL, SH.TEKI_CD,")
+            strSQL.AppendLine(" SH.TEKI_NM1, SH.TEKI_NM2, SH.MEMO, SH.FILE_PATH, SH.CHECK_FL, SH.DEN_FL,")
+            strSQL.AppendLine(" SH.TENSO_FL, SH.SIH_FL, SH.IMPORT_FL, SH.TOTAL_KIN, SH.LINE_CNT, @LOG_FL,")
+            strSQL.AppendLine(" SH.TRK_YMD, @MNT_YMD, @MNT_YMD,")
+            ' A delete log records the operator who deletes; the other kinds copy the stored INPMAN.
+            If PI_LogKbn = FKDef.genmLogKbn.Delete Then
+                strSQL.AppendLine(" @INPMAN,")
+            Else
+                strSQL.AppendLine(" SH.INPMAN,")
+            End If
+            strSQL.AppendLine(" SH.CNTER, SH.MNT_PC_NM, SH.MNT_PG_ID")
+            strSQL.AppendLine("FROM ")
+            strSQL.AppendLine(" D31_SIR_HD AS SH ")
+            strSQL.AppendLine("WHERE ")
+            strSQL.AppendLine(" SH.DATA_NO = @DATA_NO AND ")
+            strSQL.AppendLine(" SH.KAISYA_CD = @KAISYA_CD ")
+
+            Dim lstParam As New List(Of System.Data.SqlClient.SqlParameter)
+            lstParam.Add(New System.Data.SqlClient.SqlParameter("@LOG_FL", CInt(PI_LogKbn)))
+            lstParam.Add(New System.Data.SqlClient.SqlParameter("@MNT_YMD", PI_MntYmd))
+            If PI_LogKbn = FKDef.genmLogKbn.Delete Then
+                lstParam.Add(New System.Data.SqlClient.SqlParameter("@INPMAN", FK01.gstrInpMan))
+            End If
+            lstParam.Add(New System.Data.SqlClient.SqlParameter("@DATA_NO", PI_DataNo))
+            lstParam.Add(New System.Data.SqlClient.SqlParameter("@KAISYA_CD", PI_KaisyaCd))
+            Err = m_Com01.RunSql(strSQL.ToString, 0, lstParam.ToArray())
+
+            Select Case Err
+                Case Com01Def.Com01Err.LockErr
+                    PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" _
+                              & vbCrLf & "(仕入履歴データヘッダ　データNo[" & PI_DataNo & "]　更新日時[" & PI_MntYmd & "])"
+                Case Com01Def.Com01Err.PrKeyErr
+                    PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" _
+                              & vbCrLf & "(仕入履歴データヘッダ　データNo[" & PI_DataNo & "]　更新日時[" & PI_MntYmd & "])"
+                Case Com01Def.Com01Err.Ok
+                    Insert_DR31_SIR_HD_LOG = 0
+                Case Else
+                    PO_ErrMsg = "仕入履歴データヘッダの追加に失敗しました。" _
+                              & vbCrLf & "(仕入履歴データヘッダ　データNo[" & PI_DataNo & "]　更新日時[" & PI_MntYmd & "])"
+            End Select
+
+        Catch ex As Exception
+            Dim st As StackFrame = (New StackTrace).GetFrame(0)
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & st.GetMethod.ReflectedType.ToString() & vbCrLf & st.GetMethod.Name
+        End Try
+
+    End Function
+
+    ''' <summary>
+    ''' 仕入データボディ(D32_SIR_BD)の1伝票の全明細を仕入履歴データボディ(DR32_SIR_BD_LOG)へ写す。
+    ''' </summary>
+    ''' <param name="PI_KaisyaCd">会社コード</param>
+    ''' <param name="PI_DataNo">データNo</param>
+    ''' <param name="PI_LogKbn">ログ区分</param>
+    ''' <param name="PI_MntYmd">処理日時</param>
+    ''' <param name="PO_ErrMsg">エラーメッセージ</param>
+    ''' <returns>0:正常終了 -255:異常終了</returns>
+    Public Function Insert_DR32_SIR_BD_LOG_All(ByVal PI_KaisyaCd As String, ByVal PI_DataNo As Integer, ByVal PI_LogKbn As FKDef.genmLogKbn, _
+                                  ByVal PI_MntYmd As String, ByRef PO_ErrMsg As String) As Integer
+
+        ' Copies every body line of the data number. The body log has no LOG_FL column, so PI_LogKbn only decides INPMAN (as in CLS_D21_Htu.Insert_DR22_HTU_BD_LOG_All).
+        Insert_DR32_SIR_BD_LOG_All = -255
+
+        Dim strSQL As New StringBuilder()
+        Dim Err As Com01Def.Com01Err
+
+        Try
+            PO_ErrMsg = ""
+
+            ' The INSERT column list and the SELECT list are matched by position.
+            strSQL.Append("INSERT INTO DR32_SIR_BD_LOG ")
+            strSQL.Append("(")
+            strSQL.Append(" KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, JDATA_NO,")
+            strSQL.Append(" JYU_NO, JMEI_SEQ, HDATA_NO, HTU_NO, HMEI_SEQ, UDATA_NO,")
+            strSQL.Append(" UMEI_SEQ, SOUKO_CD, LOT_RENBAN, LOT_NO, HIN_CD, SUNPOU_1,")
+            strSQL.Append(" SUNPOU_2, SUNPOU_3, SUNPOU_4, KOUSA_1_P, KOUSA_1_N, KOUSA_2_P,")
+            strSQL.Append(" KOUSA_2_N, KOUSA_3_P, KOUSA_3_N, KOUSA_4_P, KOUSA_4_N, HIN_NM1,")
+            strSQL.Append(" KIKAKU, HIN_SYU_CD, KOUSEIHIN_FL, SET_OYAKO_FL, KAZEI_CD, ZEIRIT,")
+            strSQL.Append(" G_TANKA_KBN, TANI_JUR, SUR, SIR_NAGASA, INSU, SUR_TANI_NM,")
+            strSQL.Append(" JUR, TANKA, SUR_TANKA_ZEIOFF, JUR_TANKA_ZEIOFF, KIN, ZEIOFF,")
+            strSQL.Append(" ZEI, IKKATUZEI, KAIK_IKKATUZEI, MIHA_IKKATUZEI, BIKOU, MILL_NO,")
+            strSQL.Append(" SEI_DATA_NO, CHECK_MK, CHOKUSO_FL, DEN_NO, DEN_YMD, GENTANKA,")
+            strSQL.Append(" TANKA_ZEIOFF, Z_G_TANKA_KBN, Z_TANKA, TRK_YMD, MNT_YMD, CHG_YMD,")
+            strSQL.Append(" INPMAN, CNTER")
+            strSQL.AppendLine(") ")
+            strSQL.AppendLine("SELECT ")
+            strSQL.AppendLine(" SB.KAISYA_CD, SB.DATA_NO, SB.MEI_SEQ, SB.LINE_NO, SB.DENKU_CD, SB.JDATA_NO,")
+            strSQL.AppendLine(" SB.JYU_NO, SB.JMEI_SEQ, SB.HDATA_NO, SB.HTU_NO, SB.HMEI_SEQ, SB.UDATA_NO,")
+            strSQL.AppendLine(" SB.UMEI_SEQ, SB.SOUKO_CD, SB.LOT_RENBAN, SB.LOT_NO, SB.HIN_CD, SB.SUNPOU_1,")
+            strSQL.AppendLine(" SB.SUNPOU_2, SB.SUNPOU_3, SB.SUNPOU_4, SB.KOUSA_1_P, SB.KOUSA_1_N, SB.KOUSA_2_P,")
+            strSQL.AppendLine(" SB.KOUSA_2_N, SB.KOUSA_3_P, SB.KOUSA_3_N, SB.KOUSA_4_P, SB.KOUSA_4_N, SB.HIN_NM1,")
+            strSQL.AppendLine(" SB.KIKAKU, SB.HIN_SYU_CD, SB.KOUSEIHIN_FL, SB.SET_OYAKO_FL, SB.KAZEI_CD, SB.ZEIRIT,")
+            strSQL.AppendLine(" SB.G_TANKA_KBN, SB.TANI_JUR, SB.SUR, SB.SIR_NAGASA, SB.INSU, SB.SUR_TANI_NM,")
+            strSQL.AppendLine(" SB.JUR, SB.TANKA, SB.SUR_TANKA_ZEIOFF, SB.JUR_TANKA_ZEIOFF, SB.KIN, SB.ZEIOFF,")
+            strSQL.AppendLine(" SB.ZEI, SB.IKKATUZEI, SB.KAIK_IKKATUZEI, SB.MIHA_IKKATUZEI, SB.BIKOU, SB.MILL_NO,")
+            strSQL.AppendLine(" SB.SEI_DATA_NO, SB.CHECK_MK, SB.CHOKUSO_FL, SB.DEN_NO, SB.DEN_YMD, SB.GENTANKA,")
+            strSQL.AppendLine(" SB.TANKA_ZEIOFF, SB.Z_G_TANKA_KBN, SB.Z_TANKA, SB.TRK_YMD, @MNT_YMD, @MNT_YMD,")
+            ' A delete log records the operator who deletes; the other kinds copy the stored INPMAN.
+            If PI_LogKbn = FKDef.genmLogKbn.Delete Then
+                strSQL.AppendLine(" @INPMAN,")
+            Else
+                strSQL.AppendLine(" SB.INPMAN,")
+            End If
+            strSQL.AppendLine(" SB.CNTER")
+            strSQL.AppendLine("FROM ")
+            strSQL.AppendLine(" D32_SIR_BD AS SB ")
+            strSQL.AppendLine("WHERE ")
+            strSQL.AppendLine(" SB.DATA_NO = @DATA_NO AND ")
+            strSQL.AppendLine(" SB.KAISYA_CD = @KAISYA_CD ")
+
+            Dim lstParam As New List(Of System.Data.SqlClient.SqlParameter)
+            lstParam.Add(New System.Data.SqlClient.SqlParameter("@MNT_YMD", PI_MntYmd))
+            If PI_LogKbn = FKDef.genmLogKbn.Delete Then
+                lstParam.Add(New System.Data.SqlClient.SqlParameter("@INPMAN", FK01.gstrInpMan))
+            End If
+            lstParam.Add(New System.Data.SqlClient.SqlParameter("@DATA_NO", PI_DataNo))
+            lstParam.Add(New System.Data.SqlClient.SqlParameter("@KAISYA_CD", PI_KaisyaCd))
+            Err = m_Com01.RunSql(strSQL.ToString, 0, lstParam.ToArray())
+
+            Select Case Err
+                Case Com01Def.Com01Err.LockErr
+                    PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" _
+                              & vbCrLf & "(仕入履歴データボディ　データNo[" & PI_DataNo & "]　明細SEQ[全て]　更新日時[" & PI_MntYmd & "])"
+                Case Com01Def.Com01Err.PrKeyErr
+                    PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" _
+                              & vbCrLf & "(仕入履歴データボディ　データNo[" & PI_DataNo & "]　明細SEQ[全て]　更新日時[" & PI_MntYmd & "])"
+                Case Com01Def.Com01Err.Ok
+                    Insert_DR32_SIR_BD_LOG_All = 0
+                Case Else
+                    PO_ErrMsg = "仕入履歴データボディの追加に失敗しました。" _
+                              & vbCrLf & "(仕入履歴データボディ　データNo[" & PI_DataNo & "]　明細SEQ[全て]　更新日時[" & PI_MntYmd & "])"
+            End Select
+
+        Catch ex As Exception
+            Dim st As StackFrame = (New StackTrace).GetFrame(0)
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & st.GetMethod.ReflectedType.ToString() & vbCrLf & st.GetMethod.Name
+        End Try
+
+    End Function
+
+    ''' <summary>
+    ''' 消費税繰り延べ処理済データ(D36_SIR_KESI)を削除する
+    ''' </summary>
+    ''' <param name="PI_KaisyaCd">会社コード</param>
+    ''' <param name="PI_DataNo">データNo</param>
+    ''' <param name="PO_ErrMsg">エラーメッセージ</param>
+    ''' <param name="PI_MeiSeq">明細SEQ(-1:全て)</param>
+    ''' <returns>0:正常終了 -255:異常終了</returns>
+    Function Delete_D36_SIR_KESI(ByVal PI_KaisyaCd As String, ByVal PI_DataNo As Integer, ByRef PO_ErrMsg As String, Optional ByVal PI_MeiSeq As Integer = -1) As Integer
+
+        ' Same rules as Delete_D32_SIR_BD: -1 deletes every line of the data number, and no
+        ' matching row is not an error.
+        Delete_D36_SIR_KESI = -255
+
+        Try
+
+            PO_ErrMsg = ""
+            Dim RC As Com01Def.Com01Err
+            Dim strSQL As String = ""
+            Dim lstParam As New List(Of System.Data.SqlClient.SqlParameter)
+            strSQL = strSQL & "DELETE FROM D36_SIR_KESI "
+            strSQL = strSQL & "WHERE "
+            strSQL = strSQL & " DATA_NO = @DATA_NO AND "
+            lstParam.Add(New System.Data.SqlClient.SqlParameter("@DATA_NO", PI_DataNo))
+            If PI_MeiSeq <> -1 Then
+                strSQL = strSQL & " MEI_SEQ = @MEI_SEQ AND "
+                lstParam.Add(New System.Data.SqlClient.SqlParameter("@MEI_SEQ", PI_MeiSeq))
+            End If
+            strSQL = strSQL & " KAISYA_CD = @KAISYA_CD "
+            lstParam.Add(New System.Data.SqlClient.SqlParameter("@KAISYA_CD", PI_KaisyaCd))
+
+            RC = m_Com01.RunSql(strSQL, 0, lstParam.ToArray())
+
+            Dim strKey As String
+            If PI_MeiSeq <> -1 Then
+                strKey = "(消費税繰り延べ処理済データ　データNo[" & CStr(PI_DataNo) & "]　明細SEQ[" & CStr(PI_MeiSeq) & "])"
+            Else
+                strKey = "(消費税繰り延べ処理済データ　データNo[" & CStr(PI_DataNo) & "]　明細SEQ[全て])"
+            End If
+            Select Case RC
+                Case Com01Def.Com01Err.LockErr
+                    PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf & strKey
+                Case Com01Def.Com01Err.Ok
+                    Delete_D36_SIR_KESI = 0
+                Case Else
+                    PO_ErrMsg = "消費税繰り延べ処理済データの削除に失敗しました。" & vbCrLf & strKey
+            End Select
+
+        Catch ex As Exception
+            Dim st As StackFrame = New StackTrace().GetFrame(0)
+            PO_ErrMsg = ex.Message + vbCrLf + vbCrLf + st.GetMethod().ReflectedType.ToString() + vbCrLf + st.GetMethod().Name
+        End Try
+
+    End Function
+
 End Class

@@ -495,4 +495,134 @@ PROC_ERR:
 
     End Function
 
+    '#########################################################################################
+    ' M52_HIN　Update (最終仕入単価)
+    '#########################################################################################
+    ''' <summary>
+    ''' 商品マスタの最終仕入日・最終仕入単価(税抜)を更新する。単価区分 "K" は重量(JUR_)の、それ以外は
+    ''' 員数(SUR_)の項目を更新する(Lock_M52_HIN が読む項目と同じ)。
+    ''' </summary>
+    ''' <param name="PI_EndTnk">商品コード・単価区分・単価(税抜)・仕入日付</param>
+    ''' <param name="PI_MntYmd">処理日時</param>
+    ''' <param name="PO_ErrMsg">エラーメッセージ</param>
+    ''' <returns>0:正常終了 -255:異常終了</returns>
+    Private Function Update_M52_HIN(ByRef PI_EndTnk As typEndTnk, _
+                                    ByVal PI_MntYmd As String, _
+                                    ByRef PO_ErrMsg As String) As Integer
+
+        Update_M52_HIN = -255
+
+        Try
+            PO_ErrMsg = ""
+            Dim LR_Com01Err As Com01Def.Com01Err
+            Dim strSql As String = ""
+
+            strSql = strSql & "UPDATE M52_HIN SET "
+            If PI_EndTnk.TANKA_KBN = "K" Then
+                strSql = strSql & " JUR_ENDS_DAY = @ENDS_DAY, "            '重量最終仕入日
+                strSql = strSql & " JUR_ENDS_TNK_NUKI = @ENDS_TNK_NUKI, "  '重量最終仕入単価税抜
+            Else
+                strSql = strSql & " SUR_ENDS_DAY = @ENDS_DAY, "            '員数最終仕入日
+                strSql = strSql & " SUR_ENDS_TNK_NUKI = @ENDS_TNK_NUKI, "  '員数最終仕入単価税抜
+            End If
+            strSql = strSql & " MNT_YMD = @MNT_YMD, "
+            strSql = strSql & " INPMAN = @INPMAN "
+            strSql = strSql & "WHERE "
+            strSql = strSql & " HIN_CD = @HIN_CD AND "
+            strSql = strSql & " KAISYA_CD = @KAISYA_CD "
+
+            LR_Com01Err = m_Com01.RunSql(strSql, 0, New System.Data.SqlClient.SqlParameter() { _
+                                         New System.Data.SqlClient.SqlParameter("@ENDS_DAY", PI_EndTnk.ENDS_DAY), _
+                                         New System.Data.SqlClient.SqlParameter("@ENDS_TNK_NUKI", PI_EndTnk.ENDS_TNK_NUKI), _
+                                         New System.Data.SqlClient.SqlParameter("@MNT_YMD", PI_MntYmd), _
+                                         New System.Data.SqlClient.SqlParameter("@INPMAN", FK01.gstrInpMan), _
+                                         New System.Data.SqlClient.SqlParameter("@HIN_CD", PI_EndTnk.HIN_CD), _
+                                         New System.Data.SqlClient.SqlParameter("@KAISYA_CD", PI_EndTnk.KAISYA_CD)})
+            Select Case LR_Com01Err
+                Case Com01Def.Com01Err.Ok
+                Case Com01Def.Com01Err.LockErr
+                    PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & _
+                                vbNewLine & "(商品マスタ　商品コード[" & PI_EndTnk.HIN_CD & "])"
+                    Exit Function
+                Case Else
+                    PO_ErrMsg = "商品マスタの更新に失敗しました。" & _
+                                vbNewLine & "(商品マスタ　商品コード[" & PI_EndTnk.HIN_CD & "])"
+                    Exit Function
+            End Select
+
+            Update_M52_HIN = 0
+
+        Catch ex As Exception
+            Dim objStkFrame As StackFrame = New StackTrace().GetFrame(0)
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & _
+                        objStkFrame.GetMethod.ReflectedType.ToString & vbCrLf & _
+                        objStkFrame.GetMethod.Name
+        End Try
+
+    End Function
+
+    '#########################################################################################
+    ' M55_SIRSK_HIN_TNK　Update
+    '#########################################################################################
+    ''' <summary>
+    ''' 仕入先別商品単価マスタの適用単価(税抜)・適用日を更新する(Insert_M55_SIRSK_HIN_TNK と同じ項目)。
+    ''' </summary>
+    ''' <param name="PI_EndTnk">仕入先・商品・単価区分・単価(税抜)・仕入日付</param>
+    ''' <param name="PI_MntYmd">処理日時</param>
+    ''' <param name="PO_ErrMsg">エラーメッセージ</param>
+    ''' <returns>0:正常終了 -255:異常終了</returns>
+    Private Function Update_M55_SIRSK_HIN_TNK(ByRef PI_EndTnk As typEndTnk, _
+                                              ByVal PI_MntYmd As String, _
+                                              ByRef PO_ErrMsg As String) As Integer
+
+        Update_M55_SIRSK_HIN_TNK = -255
+
+        Try
+            PO_ErrMsg = ""
+            Dim LR_Com01Err As Com01Def.Com01Err
+            Dim strSql As String = ""
+
+            strSql = strSql & "UPDATE M55_SIRSK_HIN_TNK SET "
+            strSql = strSql & " ENDS_TNK_NUKI = @ENDS_TNK_NUKI, "     '適用単価（税抜）
+            strSql = strSql & " ENDS_DAY = @ENDS_DAY, "               '適用に設定日
+            strSql = strSql & " MNT_YMD = @MNT_YMD, "                 '最終メンテ日
+            strSql = strSql & " INPMAN = @INPMAN "                    '入力者
+            strSql = strSql & "WHERE "
+            strSql = strSql & " SIRSK_CD = @SIRSK_CD AND "
+            strSql = strSql & " HIN_CD = @HIN_CD AND "
+            strSql = strSql & " TANKA_KBN = @TANKA_KBN AND "
+            strSql = strSql & " KAISYA_CD = @KAISYA_CD "
+
+            LR_Com01Err = m_Com01.RunSql(strSql, 0, New System.Data.SqlClient.SqlParameter() { _
+                                         New System.Data.SqlClient.SqlParameter("@ENDS_TNK_NUKI", PI_EndTnk.ENDS_TNK_NUKI), _
+                                         New System.Data.SqlClient.SqlParameter("@ENDS_DAY", PI_EndTnk.ENDS_DAY), _
+                                         New System.Data.SqlClient.SqlParameter("@MNT_YMD", PI_MntYmd), _
+                                         New System.Data.SqlClient.SqlParameter("@INPMAN", FK01.gstrInpMan), _
+                                         New System.Data.SqlClient.SqlParameter("@SIRSK_CD", PI_EndTnk.SIRSK_CD), _
+                                         New System.Data.SqlClient.SqlParameter("@HIN_CD", PI_EndTnk.HIN_CD), _
+                                         New System.Data.SqlClient.SqlParameter("@TANKA_KBN", PI_EndTnk.TANKA_KBN), _
+                                         New System.Data.SqlClient.SqlParameter("@KAISYA_CD", PI_EndTnk.KAISYA_CD)})
+            Select Case LR_Com01Err
+                Case Com01Def.Com01Err.Ok
+                Case Com01Def.Com01Err.LockErr
+                    PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & _
+                                vbNewLine & "(仕入先別商品単価マスタ　仕入先コード[" & PI_EndTnk.SIRSK_CD & "]　商品コード[" & PI_EndTnk.HIN_CD & "]　単価区分[" & PI_EndTnk.TANKA_KBN & "])"
+                    Exit Function
+                Case Else
+                    PO_ErrMsg = "仕入先別商品単価マスタの更新に失敗しました。" & _
+                                vbNewLine & "(仕入先別商品単価マスタ　仕入先コード[" & PI_EndTnk.SIRSK_CD & "]　商品コード[" & PI_EndTnk.HIN_CD & "]　単価区分[" & PI_EndTnk.TANKA_KBN & "])"
+                    Exit Function
+            End Select
+
+            Update_M55_SIRSK_HIN_TNK = 0
+
+        Catch ex As Exception
+            Dim objStkFrame As StackFrame = New StackTrace().GetFrame(0)
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & _
+                        objStkFrame.GetMethod.ReflectedType.ToString & vbCrLf & _
+                        objStkFrame.GetMethod.Name
+        End Try
+
+    End Function
+
 End Class

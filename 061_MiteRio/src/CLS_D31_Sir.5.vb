@@ -4,6 +4,16 @@ Option Explicit On
 Imports System.Data.SqlClient
 Partial Public Class CLS_D31_Sir
 
+    ' Result codes of InsertOneDenpyo_IkkatuZei, the values the sibling functions of this class
+    ' return: 0 success, -100 changed by another terminal and -150 deleted (both passed on from
+    ' Lock_M42_SIRSK unchanged), -255 any other failure.
+    Private Enum EnmErrorReturnCode As Integer
+        R_OK = 0
+        R_I_ERR = -100
+        R_NO = -150
+        R_S_ERR = -255
+    End Enum
+
     ''' --------------------------------------------------------------------------------
     ''' <summary>
     '''     仕入伝票の新規追加（１行づつ）【一括税の処理に使用】</summary>

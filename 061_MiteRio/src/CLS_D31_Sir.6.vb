@@ -82,7 +82,7 @@ Partial Public Class CLS_D31_Sir
             stat = Me.MakeHtuUpdList(CLS_D31_Sir.enmKouSiji.Upd, PI_HdStruct, wkHtuUpdArr, PO_ErrMsg)
             ' Only -100 from MakeHtuUpdList is passed through. Any other failure returns -255 with
             ' PO_ErrMsg set.
-            If stat <> FKDef.RC_NORMAL Then
+            If stat <> Com01Def.C_OK Then
                 If stat = -100 Then
                     retstat = stat
                 End If
@@ -145,7 +145,7 @@ Partial Public Class CLS_D31_Sir
             'トランザクションの開始
             '******************************************************
             If PI_CanCommit = True Then
-                If m_Com01.BeginTrans() <> FKDef.RC_NORMAL Then
+                If m_Com01.BeginTrans() <> Com01Def.C_OK Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     GoTo UpdateOneDenpyo_EXIT
                 End If
@@ -160,12 +160,12 @@ Partial Public Class CLS_D31_Sir
                 stat = Me.Lock_D21_HTU_HD(PI_HdStruct.KAISYA_CD, wkHtuUpd.HDATA_NO, PO_ErrMsg, wkHtuUpd.CNTER)
                 wkHtuUpd = Nothing
                 Select Case stat
-                    Case FKDef.RC_NORMAL
+                    Case Com01Def.C_OK
                         ' 正常終了　受注ヘッダの更新
                         wkHtuUpd = wkHtuUpdArr(ii)
                         stat = Me.Update_D21_HTU_HD(PI_HdStruct.KAISYA_CD, wkHtuUpd.HDATA_NO, PO_ErrMsg)
                         wkHtuUpd = Nothing
-                        If stat <> FKDef.RC_NORMAL Then
+                        If stat <> Com01Def.C_OK Then
                             GoTo UpdateOneDenpyo_EXIT
                         End If
                     Case -150
@@ -185,7 +185,7 @@ Partial Public Class CLS_D31_Sir
             stat = Lock_M42_SIRSK(PI_HdStruct.KAISYA_CD, PI_HdStruct.SIRSK_CD, PO_ErrMsg, _
                                                           PI_HdStruct.CNTER_Sir)
             Select Case stat
-                Case FKDef.RC_NORMAL
+                Case Com01Def.C_OK
                     ' 正常終了
                 Case -150, -100
                     ' 更新済みor排他エラー
@@ -203,7 +203,7 @@ Partial Public Class CLS_D31_Sir
             stat = Lock_D31_SIR_HD(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, PO_ErrMsg, _
                                                             PI_HdStruct.CNTER)
             Select Case stat
-                Case FKDef.RC_NORMAL
+                Case Com01Def.C_OK
                     ' 正常終了
                 Case -150, -100
                     ' 更新済みor排他エラー
@@ -217,7 +217,7 @@ Partial Public Class CLS_D31_Sir
             End Select
 
             stat = Update_D31_SIR_HD(PI_HdStruct, PI_MntYmd, PO_ErrMsg)
-            If stat <> FKDef.RC_NORMAL Then
+            If stat <> Com01Def.C_OK Then
                 GoTo UpdateOneDenpyo_EXIT
             End If
 
@@ -225,13 +225,13 @@ Partial Public Class CLS_D31_Sir
             ' 出荷処理（削除）
             '******************************************************
             stat = Delete_R21_SIRSHA(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, False, PO_ErrMsg)
-            If stat <> FKDef.RC_NORMAL Then
+            If stat <> Com01Def.C_OK Then
                 GoTo UpdateOneDenpyo_EXIT
             End If
 
             '仕入先毎取引先毎在庫集計の更新（削除）
             stat = Delete_R22_SIHA(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, False, PO_ErrMsg)
-            If stat <> FKDef.RC_NORMAL Then
+            If stat <> Com01Def.C_OK Then
                 GoTo UpdateOneDenpyo_EXIT
             End If
 
@@ -239,7 +239,7 @@ Partial Public Class CLS_D31_Sir
             ' 倉庫別商品別在庫（有効のみ）の更新（削除）
             '******************************************************
             stat = Delete_R31_SOUKO_HIN(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, PO_ErrMsg)
-            If stat <> FKDef.RC_NORMAL Then
+            If stat <> Com01Def.C_OK Then
                 GoTo UpdateOneDenpyo_EXIT
             End If
 
@@ -247,7 +247,7 @@ Partial Public Class CLS_D31_Sir
             ' ※ロット管理・入出庫履歴の削除
             '******************************************************
             stat = Delete_R33_LOT(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, PO_ErrMsg)
-            If stat <> FKDef.RC_NORMAL Then
+            If stat <> Com01Def.C_OK Then
                 GoTo UpdateOneDenpyo_EXIT
             End If
 
@@ -256,7 +256,7 @@ Partial Public Class CLS_D31_Sir
             '************************************************
             If PI_HdStruct.AutoMake_KesaiYoteiData Then
                 stat = Delete_R23_KESAI_YOTEI(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, PO_ErrMsg)
-                If stat <> FKDef.RC_NORMAL Then
+                If stat <> Com01Def.C_OK Then
                     GoTo UpdateOneDenpyo_EXIT
                 End If
             End If
@@ -293,7 +293,7 @@ Partial Public Class CLS_D31_Sir
 
                                         ' ロット連番の採番
                                         stat = FK01.FK01_GetSaiban_Oya(True, "B", 0, wkSirBd.LOT_RENBAN, PO_ErrMsg, 0, 0)
-                                        If stat <> FKDef.RC_NORMAL Then GoTo UpdateOneDenpyo_EXIT
+                                        If stat <> Com01Def.C_OK Then GoTo UpdateOneDenpyo_EXIT
 
                                         If Trim(wkSirBd.LOT_NO) = "" Then
                                             ' This keeps the date from its third character on,
@@ -312,7 +312,7 @@ Partial Public Class CLS_D31_Sir
 
                         ' 仕入伝票内訳の追加　※新規仕入伝票を１件登録する場合に使用　※更新時（入力可能な場合）にも使用
                         stat = Insert_D32_SIR_BD(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, wkSirBd, PI_MntYmd, PO_ErrMsg)
-                        If stat <> FKDef.RC_NORMAL Then
+                        If stat <> Com01Def.C_OK Then
                             GoTo UpdateOneDenpyo_EXIT
                         End If
 
@@ -323,7 +323,7 @@ Partial Public Class CLS_D31_Sir
                             ' The new receipt number is the current maximum for the order line
                             ' plus one. For example, a maximum of 3 gives 4.
                             stat = Me.GetNyuukaNoMax(PI_HdStruct.KAISYA_CD, wkSirBd.HDATA_NO, wkSirBd.HMEI_SEQ, wkNyuukaNo, 0, PO_ErrMsg)
-                            If stat <> FKDef.RC_NORMAL Then
+                            If stat <> Com01Def.C_OK Then
                                 GoTo UpdateOneDenpyo_EXIT
                             End If
                             ' The receipt date is HAIT_YMD, or DEN_YMD when HAIT_YMD is blank.
@@ -341,14 +341,14 @@ Partial Public Class CLS_D31_Sir
                                                           wkSirBd.INSU, wkSirBd.JUR,
                                                           wkSirBd.SIR_NAGASA, wkSirBd.SUR,
                                                           wkSirBd.KIN, PI_MntYmd, PO_ErrMsg)
-                            If stat <> FKDef.RC_NORMAL Then
+                            If stat <> Com01Def.C_OK Then
                                 GoTo UpdateOneDenpyo_EXIT
                             End If
 
                             ' Added and changed lines pass their own NYUUKA_FL. Deleted lines pass
                             ' the flag computed at 402.
                             stat = Update_R32_YUKO_SOUKO_HIN(PI_HdStruct.KAISYA_CD, wkSirBd.NYUUKA_FL, wkSirBd.HDATA_NO, wkSirBd.HMEI_SEQ, PO_ErrMsg)
-                            If stat <> FKDef.RC_NORMAL Then
+                            If stat <> Com01Def.C_OK Then
                                 GoTo UpdateOneDenpyo_EXIT
                             End If
 
@@ -363,7 +363,7 @@ Partial Public Class CLS_D31_Sir
 
                                         ' ロット連番の採番
                                         stat = FK01.FK01_GetSaiban_Oya(True, "B", 0, wkSirBd.LOT_RENBAN, PO_ErrMsg, 0, 0)
-                                        If stat <> FKDef.RC_NORMAL Then GoTo UpdateOneDenpyo_EXIT
+                                        If stat <> Com01Def.C_OK Then GoTo UpdateOneDenpyo_EXIT
 
                                         If Trim(wkSirBd.LOT_NO) = "" Then
                                             wkSirBd.LOT_NO = PI_HdStruct.DEN_YMD.Substring(2) & wkSirBd.LOT_RENBAN.ToString.PadLeft(3, "0") ' 伝票日付（３文字目以降）＆３桁の連番
@@ -376,7 +376,7 @@ Partial Public Class CLS_D31_Sir
 
                         ' 仕入伝票内訳の修正　※仕入伝票１件更新時（入力可の場合）にのみ使用
                         stat = Update_D32_SIR_BD(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, wkSirBd, PI_MntYmd, PO_ErrMsg)
-                        If stat <> FKDef.RC_NORMAL Then
+                        If stat <> Com01Def.C_OK Then
                             GoTo UpdateOneDenpyo_EXIT
                         End If
 
@@ -389,12 +389,12 @@ Partial Public Class CLS_D31_Sir
                             ' MEI_SEQ, not by the order keys, and only quantities and amount are
                             ' rewritten.
                             stat = Update_D23_HTU_NYUUKA(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, wkSirBd.MEI_SEQ, wkSirBd.INSU, wkSirBd.JUR, wkSirBd.SIR_NAGASA, wkSirBd.SUR, wkSirBd.KIN, PI_MntYmd, PO_ErrMsg)
-                            If stat <> FKDef.RC_NORMAL Then
+                            If stat <> Com01Def.C_OK Then
                                 GoTo UpdateOneDenpyo_EXIT
                             End If
 
                             stat = Update_R32_YUKO_SOUKO_HIN(PI_HdStruct.KAISYA_CD, wkSirBd.NYUUKA_FL, wkSirBd.HDATA_NO, wkSirBd.HMEI_SEQ, PO_ErrMsg)
-                            If stat <> FKDef.RC_NORMAL Then
+                            If stat <> Com01Def.C_OK Then
                                 GoTo UpdateOneDenpyo_EXIT
                             End If
 
@@ -404,7 +404,7 @@ Partial Public Class CLS_D31_Sir
 
                         ' 仕入伝票内訳の削除　※仕入伝票１件更新時（入力可の場合）にのみ使用
                         stat = Delete_D32_SIR_BD(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, PO_ErrMsg, wkSirBd.MEI_SEQ)
-                        If stat <> FKDef.RC_NORMAL Then
+                        If stat <> Com01Def.C_OK Then
                             GoTo UpdateOneDenpyo_EXIT
                         End If
 
@@ -484,19 +484,19 @@ Partial Public Class CLS_D31_Sir
                             End If
 
                             stat = Delete_D23_HTU_NYUUKA(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, PO_ErrMsg, wkSirBd.MEI_SEQ)
-                            If stat <> FKDef.RC_NORMAL Then
+                            If stat <> Com01Def.C_OK Then
                                 GoTo UpdateOneDenpyo_EXIT
                             End If
 
                             stat = Update_R32_YUKO_SOUKO_HIN(PI_HdStruct.KAISYA_CD, wkHtuNyuukaFl, wkSirBd.HDATA_NO, wkSirBd.HMEI_SEQ, PO_ErrMsg)
-                            If stat <> FKDef.RC_NORMAL Then
+                            If stat <> Com01Def.C_OK Then
                                 GoTo UpdateOneDenpyo_EXIT
                             End If
                         End If
 
                         ' 消費税繰り延べ処理済データの削除（内訳単位）
                         stat = Delete_D36_SIR_KESI(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, PO_ErrMsg, wkSirBd.MEI_SEQ)
-                        If stat <> FKDef.RC_NORMAL Then
+                        If stat <> Com01Def.C_OK Then
                             GoTo UpdateOneDenpyo_EXIT
                         End If
 
@@ -507,7 +507,7 @@ Partial Public Class CLS_D31_Sir
                 '----------------------------------
                 If wkSirBd.UMEI_SEQ <> 0 And (wkSirBd.KousinSiji = CLS_D31_Sir.enmKouSiji.Del) Then
                     stat = Update_D12_URI_BD(PI_HdStruct.KAISYA_CD, PI_HdStruct.UDATA_NO, wkSirBd.UMEI_SEQ, 0, PI_MntYmd, PO_ErrMsg)
-                    If stat <> FKDef.RC_NORMAL Then
+                    If stat <> Com01Def.C_OK Then
                         GoTo UpdateOneDenpyo_EXIT
                     End If
                 End If
@@ -564,7 +564,7 @@ Partial Public Class CLS_D31_Sir
                 stat = Me.Lock_M52_HIN(EndTnkArray(i), wkMaxYMD, PO_ErrMsg)
                 Select Case stat
 
-                    Case FKDef.RC_NORMAL
+                    Case Com01Def.C_OK
 
                         ' wkMaxYMD comes back from the lock. The item master price is replaced
                         ' only when this slip's date is on or after that date, so an edit to an
@@ -572,7 +572,7 @@ Partial Public Class CLS_D31_Sir
                         If PI_HdStruct.DEN_YMD >= wkMaxYMD Then
                             EndTnkArray(i).ENDS_DAY = PI_HdStruct.DEN_YMD
                             stat = Me.Update_M52_HIN(EndTnkArray(i), PI_MntYmd, PO_ErrMsg)
-                            If stat <> FKDef.RC_NORMAL Then
+                            If stat <> Com01Def.C_OK Then
                                 GoTo UpdateOneDenpyo_EXIT
                             End If
                         End If
@@ -595,7 +595,7 @@ Partial Public Class CLS_D31_Sir
                 stat = Me.Lock_M55_SIRSK_HIN_TNK(EndTnkArray(i), wkMaxYMD, PO_ErrMsg)
                 Select Case stat
 
-                    Case FKDef.RC_NORMAL
+                    Case Com01Def.C_OK
 
                         ' A slip dated before the stored supplier price is skipped for this item
                         ' only. Continue For still moves on to the next item.
@@ -604,7 +604,7 @@ Partial Public Class CLS_D31_Sir
                         End If
                         EndTnkArray(i).ENDS_DAY = PI_HdStruct.DEN_YMD
                         stat = Me.Update_M55_SIRSK_HIN_TNK(EndTnkArray(i), PI_MntYmd, PO_ErrMsg)
-                        If stat <> FKDef.RC_NORMAL Then
+                        If stat <> Com01Def.C_OK Then
                             GoTo UpdateOneDenpyo_EXIT
                         End If
 
@@ -614,7 +614,7 @@ Partial Public Class CLS_D31_Sir
 
                         EndTnkArray(i).ENDS_DAY = PI_HdStruct.DEN_YMD
                         stat = Me.Insert_M55_SIRSK_HIN_TNK(EndTnkArray(i), PI_MntYmd, PO_ErrMsg)
-                        If stat <> FKDef.RC_NORMAL Then
+                        If stat <> Com01Def.C_OK Then
                             GoTo UpdateOneDenpyo_EXIT
                         End If
 
@@ -630,13 +630,13 @@ Partial Public Class CLS_D31_Sir
             ' 出荷処理（追加）
             '******************************************************
             stat = Insert_R21_SIRSHA(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, PI_MntYmd, PO_ErrMsg)
-            If stat <> FKDef.RC_NORMAL Then
+            If stat <> Com01Def.C_OK Then
                 GoTo UpdateOneDenpyo_EXIT
             End If
 
             '仕入先毎取引先毎在庫集計の更新（追加）
             stat = Insert_R22_SIHA(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, PI_MntYmd, PO_ErrMsg)
-            If stat <> FKDef.RC_NORMAL Then
+            If stat <> Com01Def.C_OK Then
                 GoTo UpdateOneDenpyo_EXIT
             End If
 
@@ -644,7 +644,7 @@ Partial Public Class CLS_D31_Sir
             ' 倉庫別商品別在庫（有効のみ）の更新（追加）
             '******************************************************
             stat = Insert_R31_SOUKO_HIN(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, PI_HdStruct.KAKOU_FL, PI_MntYmd, PO_ErrMsg)
-            If stat <> FKDef.RC_NORMAL Then
+            If stat <> Com01Def.C_OK Then
                 GoTo UpdateOneDenpyo_EXIT
             End If
 
@@ -652,7 +652,7 @@ Partial Public Class CLS_D31_Sir
             ' ※ロット管理・入出庫履歴の修正　修正時も「Insert_R33_LOT()」を使用
             '******************************************************
             stat = Insert_R33_LOT(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, PI_MntYmd, PO_ErrMsg)
-            If stat <> FKDef.RC_NORMAL Then
+            If stat <> Com01Def.C_OK Then
                 GoTo UpdateOneDenpyo_EXIT
             End If
 
@@ -666,7 +666,7 @@ Partial Public Class CLS_D31_Sir
                 '-------------------------------------
                 stat = Delete_D36_SIR_KESI(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, PO_ErrMsg, -1)
 
-                If stat <> FKDef.RC_NORMAL Then
+                If stat <> Com01Def.C_OK Then
                     GoTo UpdateOneDenpyo_EXIT
                 End If
 
@@ -680,7 +680,7 @@ Partial Public Class CLS_D31_Sir
                 stat = Me.InsertKesaiYoteiDataToDB(PI_HdStruct.KAISYA_CD, PI_HdStruct.SIHSK_CD, PI_HdStruct.SIME_YMD, PI_HdStruct.GokeiKin_for_KesaiYoteiData _
                                         , PI_HdStruct.UtiKaikKin_for_KesaiYoteiData, PI_HdStruct.UtiMihaKin_for_KesaiYoteiData, PI_HdStruct.KaisyuMstRec _
                                         , PI_MntYmd, False, PO_ErrMsg, PI_HdStruct.DATA_NO)
-                If stat <> FKDef.RC_NORMAL Then
+                If stat <> Com01Def.C_OK Then
                     GoTo UpdateOneDenpyo_EXIT
                 End If
 
@@ -689,12 +689,12 @@ Partial Public Class CLS_D31_Sir
             ' This runs after the loop so the order line flags see every receipt row this slip
             ' inserted, changed or deleted.
             stat = clsSirUpdate_D22_HTU_BD_NYUUKA_FL(wkKey_HtuBd_List, PO_ErrMsg)                                    'Ｄ２２ 2020.04.28
-            If stat <> FKDef.RC_NORMAL Then
+            If stat <> Com01Def.C_OK Then
                 GoTo UpdateOneDenpyo_EXIT
             End If
 
             stat = clsSirUpdate_R32_YUKO_SOUKO_HIN(wkKey_HtuBd_List, PO_ErrMsg)                                      'Ｄ２２ 2020.04.28
-            If stat <> FKDef.RC_NORMAL Then
+            If stat <> Com01Def.C_OK Then
                 GoTo UpdateOneDenpyo_EXIT
             End If
 
@@ -704,13 +704,13 @@ Partial Public Class CLS_D31_Sir
             If FK01.gunyRIREKI_KBN = FKDef.genmRirekiKbn.Yes Then
                 '仕入データファイル（履歴）の追加
                 stat = Insert_DR31_SIR_HD_LOG(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, FKDef.genmLogKbn.Update, PI_MntYmd, PO_ErrMsg)
-                If stat <> FKDef.RC_NORMAL Then
+                If stat <> Com01Def.C_OK Then
                     GoTo UpdateOneDenpyo_EXIT
                 End If
 
                 '仕入内訳データファイル（履歴）の追加
                 stat = Insert_DR32_SIR_BD_LOG_All(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, FKDef.genmLogKbn.Update, PI_MntYmd, PO_ErrMsg)
-                If stat <> FKDef.RC_NORMAL Then
+                If stat <> Com01Def.C_OK Then
                     GoTo UpdateOneDenpyo_EXIT
                 End If
             End If

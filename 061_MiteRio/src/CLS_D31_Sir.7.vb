@@ -68,7 +68,7 @@ Partial Public Class CLS_D31_Sir
             ' CanRollBack becomes True only after BeginTrans succeeds, so a failed start never
             ' triggers a RollBack in Finally.
             If PI_CanCommit = True Then
-                If m_Com01.BeginTrans() <> C_NORMAL Then
+                If m_Com01.BeginTrans() <> Com01Def.C_OK Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
@@ -89,7 +89,7 @@ Partial Public Class CLS_D31_Sir
                     Case -100
                         returnValue = -100
                         Exit Try
-                    Case C_NORMAL
+                    Case Com01Def.C_OK
                     Case Else '異常終了
                         Exit Try
                 End Select
@@ -103,27 +103,27 @@ Partial Public Class CLS_D31_Sir
                 Case -100
                     returnValue = -100
                     Exit Try
-                Case C_NORMAL
+                Case Com01Def.C_OK
                 Case Else
                     Exit Try
             End Select
 
             locRtn = Update_D31_SIR_HD(PI_HdStruct, PI_MntYmd, PO_ErrMsg)
-            If locRtn <> C_NORMAL Then Exit Try
+            If locRtn <> Com01Def.C_OK Then Exit Try
 
             ' R21 and R22 are deleted here and rebuilt after the body updates, so the rows are
             ' replaced, not edited. The True flag matches the other lump-sum function, and
             ' DeleteOneDenpyo passes False.
             locRtn = Delete_R21_SIRSHA(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, True, PO_ErrMsg)
-            If locRtn <> C_NORMAL Then Exit Try
+            If locRtn <> Com01Def.C_OK Then Exit Try
 
             locRtn = Delete_R22_SIHA(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, True, PO_ErrMsg)
-            If locRtn <> C_NORMAL Then Exit Try
+            If locRtn <> Com01Def.C_OK Then Exit Try
 
             '消込予定データを一括削除（削除対象がなくてもエラーにしない）
-            If PI_HdStruct.AutoMake_KesaiYoteiData <> enmAutoMakeKesaiYotei.DoNothing Then
+            If PI_HdStruct.AutoMake_KesaiYoteiData <> enmAutoMakeKesaiYotei.None Then
                 locRtn = Delete_R23_KESAI_YOTEI(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, PO_ErrMsg)
-                If locRtn <> C_NORMAL Then Exit Try
+                If locRtn <> Com01Def.C_OK Then Exit Try
             End If
 
             If PI_HdStruct.Bd.Count > 0 Then
@@ -133,18 +133,18 @@ Partial Public Class CLS_D31_Sir
                                                PI_HdStruct.Bd(IX),
                                                PI_MntYmd,
                                                PO_ErrMsg)
-                    If locRtn <> C_NORMAL Then Exit Try
+                    If locRtn <> Com01Def.C_OK Then Exit Try
                 Next
             End If
-            If locRtn <> C_NORMAL Then Exit Try
+            If locRtn <> Com01Def.C_OK Then Exit Try
 
             ' The reinsert runs after every D32 update. Moving it above the loop would run it
             ' against the body rows before they change.
             locRtn = Insert_R21_SIRSHA(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, PI_MntYmd, PO_ErrMsg)
-            If locRtn <> C_NORMAL Then Exit Try
+            If locRtn <> Com01Def.C_OK Then Exit Try
 
             locRtn = Insert_R22_SIHA(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, PI_MntYmd, PO_ErrMsg)
-            If locRtn <> C_NORMAL Then Exit Try
+            If locRtn <> Com01Def.C_OK Then Exit Try
 
             '消込予定データを追加（まだ消込入力を行っていない場合の仕入一括消費税の編集変更時）
             If PI_HdStruct.AutoMake_KesaiYoteiData = enmAutoMakeKesaiYotei.ReMake Then
@@ -159,7 +159,7 @@ Partial Public Class CLS_D31_Sir
                             False,
                             PO_ErrMsg,
                             PI_HdStruct.DATA_NO)
-                If locRtn <> C_NORMAL Then Exit Try
+                If locRtn <> Com01Def.C_OK Then Exit Try
             End If
 
             ' History is written after the header and body updates, with the Update log type.
@@ -170,14 +170,14 @@ Partial Public Class CLS_D31_Sir
                                                 FKDef.genmLogKbn.Update,
                                                 PI_MntYmd,
                                                 PO_ErrMsg)
-                If locRtn <> C_NORMAL Then Exit Try
+                If locRtn <> Com01Def.C_OK Then Exit Try
 
                 locRtn = Insert_DR32_SIR_BD_LOG_All(PI_HdStruct.KAISYA_CD,
                                                     PI_HdStruct.DATA_NO,
                                                     FKDef.genmLogKbn.Update,
                                                     PI_MntYmd,
                                                     PO_ErrMsg)
-                If locRtn <> C_NORMAL Then Exit Try
+                If locRtn <> Com01Def.C_OK Then Exit Try
 
             End If
 
@@ -188,7 +188,7 @@ Partial Public Class CLS_D31_Sir
                 CanRollBack = False
             End If
 
-            returnValue = C_NORMAL
+            returnValue = Com01Def.C_OK
 
         Catch ex As Exception
             ' Frame 0 of a new StackTrace is this method, so the message names this class and
@@ -244,7 +244,7 @@ Partial Public Class CLS_D31_Sir
 
             '関連する発注書の伝票情報を作成
             locRtn = MakeHtuUpdList(enmKouSiji.Del, PI_HdStruct, HtuList, PO_ErrMsg)
-            If locRtn <> C_NORMAL Then
+            If locRtn <> Com01Def.C_OK Then
                 If locRtn = -100 Then
                     returnValue = -100
                 End If
@@ -266,7 +266,7 @@ Partial Public Class CLS_D31_Sir
             End If
 
             If PI_CanCommit = True Then
-                If m_Com01.BeginTrans() <> C_NORMAL Then
+                If m_Com01.BeginTrans() <> Com01Def.C_OK Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
@@ -288,11 +288,11 @@ Partial Public Class CLS_D31_Sir
                 ElseIf locRtn = -100 Then
                     returnValue = locRtn
                     Exit Try
-                ElseIf locRtn = C_NORMAL Then
+                ElseIf locRtn = Com01Def.C_OK Then
                     locRtn = Update_D21_HTU_HD(PI_HdStruct.KAISYA_CD,
                                                HtuList(IX).HDATA_NO,
                                                PO_ErrMsg)
-                    If locRtn <> C_NORMAL Then
+                    If locRtn <> Com01Def.C_OK Then
                         Exit Try
                     End If
                 Else
@@ -308,7 +308,7 @@ Partial Public Class CLS_D31_Sir
                 Case -100
                     returnValue = -100
                     Exit Try
-                Case C_NORMAL
+                Case Com01Def.C_OK
                 Case Else '異常終了
                     Exit Try
             End Select
@@ -321,7 +321,7 @@ Partial Public Class CLS_D31_Sir
                 Case -100
                     returnValue = -100
                     Exit Try
-                Case C_NORMAL
+                Case Com01Def.C_OK
                 Case Else
                     Exit Try
             End Select
@@ -335,14 +335,14 @@ Partial Public Class CLS_D31_Sir
                                                 FKDef.genmLogKbn.Delete,
                                                 PI_MntYmd,
                                                 PO_ErrMsg)
-                If locRtn <> C_NORMAL Then Exit Try
+                If locRtn <> Com01Def.C_OK Then Exit Try
 
                 locRtn = Insert_DR32_SIR_BD_LOG_All(PI_HdStruct.KAISYA_CD,
                                                     PI_HdStruct.DATA_NO,
                                                     FKDef.genmLogKbn.Delete,
                                                     PI_MntYmd,
                                                     PO_ErrMsg)
-                If locRtn <> C_NORMAL Then Exit Try
+                If locRtn <> Com01Def.C_OK Then Exit Try
 
             End If
 
@@ -386,7 +386,7 @@ Partial Public Class CLS_D31_Sir
                                                                    NewNyuukaFl,
                                                                   .HDATA_NO, .HMEI_SEQ,
                                                                   PO_ErrMsg)
-                                If locRtn <> C_NORMAL Then Exit Try
+                                If locRtn <> Com01Def.C_OK Then Exit Try
                             End With
                         End If
                     End With
@@ -394,27 +394,27 @@ Partial Public Class CLS_D31_Sir
             End If
 
             locRtn = Delete_D31_SIR_HD(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, PO_ErrMsg)
-            If locRtn <> C_NORMAL Then Exit Try
+            If locRtn <> Com01Def.C_OK Then Exit Try
 
             locRtn = Delete_D32_SIR_BD(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, PO_ErrMsg, -1)
-            If locRtn <> C_NORMAL Then Exit Try
+            If locRtn <> Com01Def.C_OK Then Exit Try
 
             locRtn = Delete_D23_HTU_NYUUKA(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, PO_ErrMsg, -1)
-            If locRtn <> C_NORMAL Then Exit Try
+            If locRtn <> Com01Def.C_OK Then Exit Try
 
             locRtn = Delete_R21_SIRSHA(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, False, PO_ErrMsg)
-            If locRtn <> C_NORMAL Then Exit Try
+            If locRtn <> Com01Def.C_OK Then Exit Try
 
             locRtn = Delete_R22_SIHA(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, False, PO_ErrMsg)
-            If locRtn <> C_NORMAL Then Exit Try
+            If locRtn <> Com01Def.C_OK Then Exit Try
 
             ' These run after the slip, body and receipt rows are deleted, so the recomputation
             ' for each locked order no longer counts this slip.
             locRtn = clsSirUpdate_D22_HTU_BD_NYUUKA_FL(LockedList, PO_ErrMsg)
-            If locRtn <> C_NORMAL Then Exit Try
+            If locRtn <> Com01Def.C_OK Then Exit Try
 
             locRtn = clsSirUpdate_R32_YUKO_SOUKO_HIN(LockedList, PO_ErrMsg)
-            If locRtn <> C_NORMAL Then Exit Try
+            If locRtn <> Com01Def.C_OK Then Exit Try
 
             For ix As Integer = 0 To PI_HdStruct.Bd.Count - 1
                 ' Only lines tied to a sales line are touched. Each is updated under the header's
@@ -426,29 +426,29 @@ Partial Public Class CLS_D31_Sir
                                                0,
                                                PI_MntYmd,
                                                PO_ErrMsg)
-                    If locRtn <> C_NORMAL Then Exit Try
+                    If locRtn <> Com01Def.C_OK Then Exit Try
                 End If
             Next
 
             locRtn = Delete_R31_SOUKO_HIN(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, PO_ErrMsg)
-            If locRtn <> C_NORMAL Then Exit Try
+            If locRtn <> Com01Def.C_OK Then Exit Try
 
             locRtn = Delete_R33_LOT(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, PO_ErrMsg)
-            If locRtn <> C_NORMAL Then Exit Try
+            If locRtn <> Com01Def.C_OK Then Exit Try
 
             locRtn = Delete_D36_SIR_KESI(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, PO_ErrMsg, -1)
-            If locRtn <> C_NORMAL Then Exit Try
+            If locRtn <> Com01Def.C_OK Then Exit Try
 
             '自動作成した消込予定データを一括削除（削除対象がなくてもエラーにしない）
             locRtn = Delete_R23_KESAI_YOTEI(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, PO_ErrMsg)
-            If locRtn <> C_NORMAL Then Exit Try
+            If locRtn <> Com01Def.C_OK Then Exit Try
 
             If PI_CanCommit = True Then
                 m_Com01.Commit()
                 CanRollBack = False
             End If
 
-            returnValue = C_NORMAL
+            returnValue = Com01Def.C_OK
 
         Catch ex As Exception
             PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & New StackTrace().GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & New StackTrace().GetFrame(0).GetMethod.Name
@@ -505,7 +505,7 @@ Partial Public Class CLS_D31_Sir
             End If
 
             If PI_CanCommit = True Then
-                If m_Com01.BeginTrans() <> C_NORMAL Then
+                If m_Com01.BeginTrans() <> Com01Def.C_OK Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
@@ -523,7 +523,7 @@ Partial Public Class CLS_D31_Sir
                     Case -100
                         returnValue = -100
                         Exit Try
-                    Case C_NORMAL
+                    Case Com01Def.C_OK
                     Case Else '異常終了
                         Exit Try
                 End Select
@@ -537,7 +537,7 @@ Partial Public Class CLS_D31_Sir
                 Case -100
                     returnValue = -100
                     Exit Try
-                Case C_NORMAL
+                Case Com01Def.C_OK
                 Case Else
                     Exit Try
             End Select
@@ -550,43 +550,43 @@ Partial Public Class CLS_D31_Sir
                                                 FKDef.genmLogKbn.Delete,
                                                 PI_MntYmd,
                                                 PO_ErrMsg)
-                If locRtn <> C_NORMAL Then Exit Try
+                If locRtn <> Com01Def.C_OK Then Exit Try
 
                 locRtn = Insert_DR32_SIR_BD_LOG_All(PI_HdStruct.KAISYA_CD,
                                                     PI_HdStruct.DATA_NO,
                                                     FKDef.genmLogKbn.Delete,
                                                     PI_MntYmd,
                                                     PO_ErrMsg)
-                If locRtn <> C_NORMAL Then Exit Try
+                If locRtn <> Com01Def.C_OK Then Exit Try
 
             End If
 
             locRtn = Delete_D31_SIR_HD(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, PO_ErrMsg)
-            If locRtn <> C_NORMAL Then Exit Try
+            If locRtn <> Com01Def.C_OK Then Exit Try
 
             locRtn = Delete_D32_SIR_BD(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, PO_ErrMsg, -1)
-            If locRtn <> C_NORMAL Then Exit Try
+            If locRtn <> Com01Def.C_OK Then Exit Try
 
             ' True as in the lump-sum update. DeleteOneDenpyo passes False for the same tables.
             locRtn = Delete_R21_SIRSHA(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, True, PO_ErrMsg)
-            If locRtn <> C_NORMAL Then Exit Try
+            If locRtn <> Com01Def.C_OK Then Exit Try
 
             locRtn = Delete_R22_SIHA(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, True, PO_ErrMsg)
-            If locRtn <> C_NORMAL Then Exit Try
+            If locRtn <> Com01Def.C_OK Then Exit Try
 
             '削除対象データがなくてもエラーにしない
             locRtn = Delete_D36_SIR_KESI(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, PO_ErrMsg, -1)
-            If locRtn <> C_NORMAL Then Exit Try
+            If locRtn <> Com01Def.C_OK Then Exit Try
 
             locRtn = Delete_R23_KESAI_YOTEI(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, PO_ErrMsg)
-            If locRtn <> C_NORMAL Then Exit Try
+            If locRtn <> Com01Def.C_OK Then Exit Try
 
             If PI_CanCommit = True Then
                 m_Com01.Commit()
                 CanRollBack = False
             End If
 
-            returnValue = C_NORMAL
+            returnValue = Com01Def.C_OK
 
         Catch ex As Exception
             PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & New StackTrace().GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & New StackTrace().GetFrame(0).GetMethod.Name

@@ -94,8 +94,8 @@ Partial Public Class CLS_D31_Sir
                     Case enmKouSiji.Upd
                         '変更
                         If PI_HdStruct.Bd(Sii).KousinSiji = enmKouSiji.Del Or
-                            PI_HdStruct.Bd(Sii).KousinSiji = enmKouSiji.UpdHassei Or
-                            PI_HdStruct.Bd(Sii).KousinSiji = enmKouSiji.UpdTyuusi Then
+                            PI_HdStruct.Bd(Sii).KousinSiji = enmKouSiji.Add Or
+                            PI_HdStruct.Bd(Sii).KousinSiji = enmKouSiji.Upd Then
                             '更新時に変更するデータは発注のロックとチェックが必要
                             LockNecessary = True
                         End If

@@ -77,7 +77,7 @@ Partial Module MDL_C22_001
 				PO_TekiyouLstIdx = PO_TekiyouLst.Count - 1
 			End If
 
-			AddToTekiyouLst = RTN_OK
+			AddToTekiyouLst = Com01Def.C_OK
 
 		Catch ex As Exception
 			Dim st As New StackTrace()
@@ -146,7 +146,7 @@ Partial Module MDL_C22_001
 				PO_KozaLstIdx = PO_KozaLst.Count - 1
 			End If
 
-			AddToKozaLst = RTN_OK
+			AddToKozaLst = Com01Def.C_OK
 
 		Catch ex As Exception
 			Dim st As New StackTrace()
@@ -211,7 +211,7 @@ Partial Module MDL_C22_001
 				PO_HinSyuLstIdx = PO_HinSyuLst.Count - 1
 			End If
 
-			AddToHinSyuLst = RTN_OK
+			AddToHinSyuLst = Com01Def.C_OK
 
 		Catch ex As Exception
 			Dim st As New StackTrace()
@@ -273,7 +273,7 @@ Partial Module MDL_C22_001
 				PO_KazeiLstIdx = PO_KazeiLst.Count - 1
 			End If
 
-			AddToKazeiLst = RTN_OK
+			AddToKazeiLst = Com01Def.C_OK
 
 		Catch ex As Exception
 			Dim st As New StackTrace()
@@ -387,7 +387,7 @@ Partial Module MDL_C22_001
 			' Results outside ±9,999,999 are treated as overflow, just like an OverflowException.
 			If -9999999 <= decRetValue AndAlso decRetValue <= 9999999 Then
 				'OK
-				AutoCalc_NobeNagasa = RTN_OK
+				AutoCalc_NobeNagasa = Com01Def.C_OK
 			Else
 				bOverflow = True
 			End If
@@ -534,7 +534,7 @@ Partial Module MDL_C22_001
 			' which accept values down to their negative limits.
 			If 0 <= decRetValue AndAlso decRetValue <= 999999.999999 Then
 				'OK
-				AutoCalc_TaniJur = RTN_OK
+				AutoCalc_TaniJur = Com01Def.C_OK
 			Else
 				bOverflow = True
 			End If
@@ -648,7 +648,7 @@ Partial Module MDL_C22_001
 
 			If -9999999 <= decRetValue AndAlso decRetValue <= 9999999 Then
 				'OK
-				AutoCalc_Jur = RTN_OK
+				AutoCalc_Jur = Com01Def.C_OK
 			Else
 				bOverflow = True
 			End If
@@ -712,7 +712,7 @@ Partial Module MDL_C22_001
 			' The accepted range is lopsided: down to -999,999,999 but up to 9,999,999,999.
 			If -999999999 <= decRetValue AndAlso decRetValue <= 9999999999D Then
 				'OK
-				AutoCalc_Genka = RTN_OK
+				AutoCalc_Genka = Com01Def.C_OK
 			Else
 				bOverflow = True
 			End If

@@ -756,7 +756,7 @@ NEXT_ROW:
                 PO_HdStruct.BUKA_CD = g_TanLst(CInt(PI_ImpData("TanLstIdx"))).TanMst.BUKA_CD.Trim
                 PO_HdStruct.JIGYOU_CD = g_TanLst(CInt(PI_ImpData("TanLstIdx"))).TanMst.JIGYOU_CD.Trim
             Else
-                If FK01.gunyINP_TAN_KBN = FK01.INP_TAN_KBN.K_TANTO Then
+                If FK01.gunyINP_TAN_KBN = FKDef.genmInpTanKbn.Master Then
                     ' BUKA_CD and JIGYOU_CD are still read through the row's TanLstIdx here, so
                     ' that column must hold a valid index even when TAN_CD was not imported.
                     PO_HdStruct.TAN_CD = g_TokskLst(CInt(PI_ImpData("TokskLstIdx"))).TokskMst.EIG_TNT_CD

@@ -65,14 +65,14 @@ Module MDL_Main
             ' This must run before any form is created, or it throws.
             Application.SetCompatibleTextRenderingDefault(False)
 
-            AppContext.gstrPgID = ProgramId
+            FK01.gstrPgID = ProgramId
 
-            If AppContext.FK01_Initialize(True, sErrMSG) <> 0 Then
+            If FK01.FK01_Initialize(True, sErrMSG) <> 0 Then
                 Exit Try
             End If
 
             'プログラム起動ログ書き込み
-            AppContext.FK01_WriteOpeLog("起動", "")
+            FK01.FK01_WriteOpeLog("起動", "")
 
             '表示前処理を実行
             Dim frmT1010 = New FRM_C30_001
@@ -85,7 +85,7 @@ Module MDL_Main
             End If
 
             ' This is skipped when an exception is thrown.
-            AppContext.FK01_Finalize()
+            FK01.FK01_Finalize()
 
         Catch ex As Exception
             ' Frame 0 is Main itself, not the throw site.

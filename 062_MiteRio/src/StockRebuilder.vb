@@ -82,7 +82,7 @@ Module StockRebuilder
             End If
 
             ' 月別総平均の算出
-            AppContext.FK01_CalcMonSimYmd(m_DelSetlYmd, MonthlyAvgYM)
+            FK01.FK01_CalcMonSimYmd(m_DelSetlYmd, MonthlyAvgYM)
             ' Keeps the first six characters to match the ZAIKO_YM keys. A shorter value throws,
             ' and the Catch ends the run with -255.
             MonthlyAvgYM = MonthlyAvgYM.Substring(0, 6)
@@ -91,7 +91,7 @@ Module StockRebuilder
             ' target.
             cSql.AppendLine("SELECT DISTINCT ZAIKO_YM FROM M65_HIN_ZAIKO_TNK WHERE KAISYA_CD ='" & gstrKaiCd & "' ORDER BY ZAIKO_YM DESC ")
             Dim rtnDs As DataSet = New DataSet()
-            intRtn = AppContext.gcnnMain.ExecuteAdapter(cSql.ToString(), rtnDs, "")
+            intRtn = FK01.gcnnMain.ExecuteAdapter(cSql.ToString(), rtnDs, "")
             Select Case intRtn
                 Case Com01Def.Com01Err.Ok
                     For iRowNo As Integer = 0 To rtnDs.Tables(0).Rows.Count - 1
@@ -252,7 +252,7 @@ Module StockRebuilder
 
             ' Both bounds are inclusive. GetZaikoLOT uses the same date column and range, so
             ' normal and lot totals cover the same movements.
-            If gunyZAIKO_KJN = AppDefinitions.StockDateMode.HaitYmd Then
+            If gunyZAIKO_KJN = FKDef.genmZaikoKjn.HaitYmd Then
                 cSql.AppendLine("R31.INOUT_YMD >= '" & gunyZAIKO_KAISI_YMD & "' AND ")
                 cSql.AppendLine("R31.INOUT_YMD <= '" & m_DelSetlYmd & "' AND ")
             Else
@@ -333,14 +333,14 @@ Module StockRebuilder
             cSql.AppendLine(" INNER JOIN D32_SIR_BD AS SB ON ")
             cSql.AppendLine(" SH.DATA_NO = SB.DATA_NO AND SH.KAISYA_CD = SB.KAISYA_CD ")
             cSql.AppendLine(" INNER JOIN C06_DENKU AS DN ON ")
-            cSql.AppendLine(" DN.TANKA_UPD_FL = " & KbnDef.Zaiko_Tna_Kei_Tg & " AND")
+            cSql.AppendLine(" DN.TANKA_UPD_FL = " & FKDef.genmTankaUpdFl.Kousin & " AND")
             cSql.AppendLine(" DN.DENKU_CD = SB.DENKU_CD AND DN.KAISYA_CD = SB.KAISYA_CD ")
             cSql.AppendLine(" INNER JOIN WC30_ZAIKO AS WK ON ")
-            cSql.AppendLine(" WK.TANA_HOU = " & gTanaCalcSir & " AND")
+            cSql.AppendLine(" WK.TANA_HOU = " & FKDef.genmTanaHou.LastSir & " AND")
             cSql.AppendLine(" WK.HIN_CD = SB.HIN_CD AND WK.KAISYA_CD = SB.KAISYA_CD ")
             cSql.AppendLine("WHERE")
             cSql.AppendLine(" SH.DEN_YMD <= '" & m_DelSetlYmd & "' AND")
-            cSql.AppendLine(" SH.KAKOU_FL = '" & KbnDef.kakou_fal_mikako & "' AND")
+            cSql.AppendLine(" SH.KAKOU_FL = '" & FKDef.genmKakouFl.Sir & "' AND")
             cSql.AppendLine(" SH.KAISYA_CD = '" & gstrKaiCd & "' ")
             ' Grouped by item only, so every warehouse and SUNPOU row of an item gets the same
             ' date. The extra work rows joined in repeat lines but cannot change MAX.
@@ -415,10 +415,10 @@ Module StockRebuilder
             cSql.AppendLine(" INNER JOIN D32_SIR_BD AS SB ON ")
             cSql.AppendLine(" SH.DATA_NO = SB.DATA_NO AND SH.KAISYA_CD = SB.KAISYA_CD ")
             cSql.AppendLine(" INNER JOIN C06_DENKU AS DN ON ")
-            cSql.AppendLine(" DN.TANKA_UPD_FL = " & KbnDef.Zaiko_Tna_Kei_Tg & " AND")
+            cSql.AppendLine(" DN.TANKA_UPD_FL = " & FKDef.genmTankaUpdFl.Kousin & " AND")
             cSql.AppendLine(" DN.DENKU_CD = SB.DENKU_CD AND DN.KAISYA_CD = SB.KAISYA_CD ")
             cSql.AppendLine(" INNER JOIN WC30_ZAIKO AS WK ON ")
-            cSql.AppendLine(" WK.TANA_HOU = " & gTanaCalcSir & " AND")
+            cSql.AppendLine(" WK.TANA_HOU = " & FKDef.genmTanaHou.LastSir & " AND")
             ' Only items that got a date in the previous step are included; a NULL date also fails
             ' this test.
             cSql.AppendLine(" RTRIM(WK.LSR_SIR_YMD) <> '' AND")
@@ -434,7 +434,7 @@ Module StockRebuilder
 
             cSql.AppendLine("WHERE ")
             cSql.AppendLine(" SH.KAISYA_CD = '" & gstrKaiCd & "' ")
-            cSql.AppendLine(" AND SH.KAKOU_FL = '" & KbnDef.kakou_fal_mikako & "' ")
+            cSql.AppendLine(" AND SH.KAKOU_FL = '" & FKDef.genmKakouFl.Sir & "' ")
             cSql.AppendLine("GROUP BY S2.HIN_CD ")
             cSql.AppendLine("  ) AS S1 ON ")
             cSql.AppendLine(" S1.HIN_CD = WK.HIN_CD ")
@@ -497,10 +497,10 @@ Module StockRebuilder
             cSql.AppendLine(" INNER JOIN D32_SIR_BD AS SB ON ")
             cSql.AppendLine(" SH.DATA_NO = SB.DATA_NO AND SH.KAISYA_CD = SB.KAISYA_CD ")
             cSql.AppendLine(" INNER JOIN C06_DENKU AS DN ON ")
-            cSql.AppendLine(" DN.TANKA_UPD_FL = " & KbnDef.Zaiko_Tna_Kei_Tg & " AND")
+            cSql.AppendLine(" DN.TANKA_UPD_FL = " & FKDef.genmTankaUpdFl.Kousin & " AND")
             cSql.AppendLine(" DN.DENKU_CD = SB.DENKU_CD AND DN.KAISYA_CD = SB.KAISYA_CD ")
             cSql.AppendLine(" INNER JOIN WC30_ZAIKO AS WK ON ")
-            cSql.AppendLine(" WK.TANA_HOU = " & gTanaCalcSir & " AND")
+            cSql.AppendLine(" WK.TANA_HOU = " & FKDef.genmTanaHou.LastSir & " AND")
             ' Only rows whose slip number the previous step set are included.
             cSql.AppendLine(" RTRIM(WK.LSR_DATA_NO) <> " & 0 & " AND")
             cSql.AppendLine(" WK.LSR_DATA_NO = SB.DATA_NO AND")
@@ -559,7 +559,7 @@ Module StockRebuilder
             cSql.Length = 0
             cSql.AppendLine("UPDATE WC30_ZAIKO SET")
             cSql.AppendLine(" LSR_SUR_TANKA = ")
-            If gunyCALC_LAST_SIR_TNK = AppDefinitions.genmCalcLastSirTnk.CalcTnk Then
+            If gunyCALC_LAST_SIR_TNK = FKDef.genmCalcLastSirTnk.CalcTnk Then
                 ' In CalcTnk mode the price is amount divided by quantity, e.g. 1,200 / 8 = 150.
                 ' NULLIF turns a zero divisor into NULL and ISNULL then gives 0, so a
                 ' zero-quantity line yields 0 instead of a division error. The SUR-side price
@@ -571,7 +571,7 @@ Module StockRebuilder
             End If
 
             cSql.AppendLine(" LSR_JUR_TANKA = ")
-            If gunyCALC_LAST_SIR_TNK = AppDefinitions.genmCalcLastSirTnk.CalcTnk Then
+            If gunyCALC_LAST_SIR_TNK = FKDef.genmCalcLastSirTnk.CalcTnk Then
                 cSql.AppendLine(" ISNULL(SB.ZEIOFF / NULLIF(SB.JUR,0) ,0) ")
             Else
                 cSql.AppendLine(" SB.JUR_TANKA_ZEIOFF  ")
@@ -587,7 +587,7 @@ Module StockRebuilder
             cSql.AppendLine("  SH.DATA_NO = SB.DATA_NO AND ")
             cSql.AppendLine("  SH.KAISYA_CD = SB.KAISYA_CD ")
             cSql.AppendLine("WHERE")
-            cSql.AppendLine(" WK.TANA_HOU = " & gTanaCalcSir & " AND")
+            cSql.AppendLine(" WK.TANA_HOU = " & FKDef.genmTanaHou.LastSir & " AND")
             cSql.AppendLine(" WK.KAISYA_CD = '" & gstrKaiCd & "' ")
 
             Dim intRtn As Integer = gcnnMain.RunSql(cSql.ToString(), 0)
@@ -647,7 +647,7 @@ Module StockRebuilder
             cSql.AppendLine("ZAIKO_YM = '" & MonthlyAvgYM & "' AND KAISYA_CD ='" & gstrKaiCd & "' ")
             cSql.AppendLine(") AS ZA ON ZA.HIN_CD =WK.HIN_CD AND WK.KAISYA_CD = ZA.KAISYA_CD ")
             cSql.AppendLine("WHERE  ")
-            cSql.AppendLine("WK.TANA_HOU = " & gTanaCalcTno13 & " AND ")
+            cSql.AppendLine("WK.TANA_HOU = " & FKDef.genmTanaHou.MonthlySoukoAve & " AND ")
             cSql.AppendLine("WK.KAISYA_CD = '" & gstrKaiCd & "' ")
 
             Dim intRtn As Integer = gcnnMain.RunSql(cSql.ToString(), 0)
@@ -694,22 +694,22 @@ Module StockRebuilder
             cSql.Length = 0
             cSql.AppendLine("UPDATE WC30_ZAIKO SET TANKA = ")
             cSql.AppendLine("CASE SUR_KANRI_KBN ")
-            cSql.AppendLine("WHEN " & KbnDef.Sur_Kbn_Sur & " THEN ")
+            cSql.AppendLine("WHEN " & FKDef.genmSurKanriKbn.KanriSur & " THEN ")
             ' A TANA_HOU outside these four values matches no WHEN, so TANKA is left NULL.
             cSql.AppendLine("	CASE TANA_HOU ")
-            cSql.AppendLine("	WHEN " & gTanaCalcHj & "  THEN SUR_HGEN_TNK_NUKI ")
-            cSql.AppendLine("	WHEN " & gTanaCalcTno13 & " THEN SUR_MONTH_AVG_TNK ")
+            cSql.AppendLine("	WHEN " & FKDef.genmTanaHou.StandardCost & "  THEN SUR_HGEN_TNK_NUKI ")
+            cSql.AppendLine("	WHEN " & FKDef.genmTanaHou.MonthlySoukoAve & " THEN SUR_MONTH_AVG_TNK ")
             ' A last purchase price of 0 falls back to the item's standard purchase price. This
             ' includes a 0 produced by a zero-quantity line in CalcTnk mode.
-            cSql.AppendLine("	WHEN " & gTanaCalcSir & "  THEN CASE LSR_SUR_TANKA WHEN 0 THEN SUR_HSIR_TNK_NUKI ELSE LSR_SUR_TANKA END ")
-            cSql.AppendLine("	WHEN " & gTanaCalcZero & " THEN 0 ")
+            cSql.AppendLine("	WHEN " & FKDef.genmTanaHou.LastSir & "  THEN CASE LSR_SUR_TANKA WHEN 0 THEN SUR_HSIR_TNK_NUKI ELSE LSR_SUR_TANKA END ")
+            cSql.AppendLine("	WHEN " & FKDef.genmTanaHou.SoukoMovingAvg & " THEN 0 ")
             cSql.AppendLine("	END ")
             cSql.AppendLine("ELSE ")
             cSql.AppendLine("	CASE TANA_HOU ")
-            cSql.AppendLine("	WHEN " & gTanaCalcHj & "  THEN JUR_HGEN_TNK_NUKI ")
-            cSql.AppendLine("	WHEN " & gTanaCalcTno13 & " THEN JUR_MONTH_AVG_TNK ")
-            cSql.AppendLine("	WHEN " & gTanaCalcSir & "  THEN CASE LSR_JUR_TANKA WHEN 0 THEN JUR_HSIR_TNK_NUKI ELSE LSR_JUR_TANKA END ")
-            cSql.AppendLine("	WHEN " & gTanaCalcZero & " THEN 0 ")
+            cSql.AppendLine("	WHEN " & FKDef.genmTanaHou.StandardCost & "  THEN JUR_HGEN_TNK_NUKI ")
+            cSql.AppendLine("	WHEN " & FKDef.genmTanaHou.MonthlySoukoAve & " THEN JUR_MONTH_AVG_TNK ")
+            cSql.AppendLine("	WHEN " & FKDef.genmTanaHou.LastSir & "  THEN CASE LSR_JUR_TANKA WHEN 0 THEN JUR_HSIR_TNK_NUKI ELSE LSR_JUR_TANKA END ")
+            cSql.AppendLine("	WHEN " & FKDef.genmTanaHou.SoukoMovingAvg & " THEN 0 ")
             cSql.AppendLine("	END ")
             cSql.AppendLine("END ")
             cSql.AppendLine("WHERE ")
@@ -762,7 +762,7 @@ Module StockRebuilder
             cSql.AppendLine("UPDATE WC30_ZAIKO SET")
             cSql.AppendLine(" ZAN_KIN  = ")
             cSql.AppendLine(" CASE SUR_KANRI_KBN ")
-            cSql.AppendLine(" WHEN " & KbnDef.Sur_Kbn_Sur & " THEN ")
+            cSql.AppendLine(" WHEN " & FKDef.genmSurKanriKbn.KanriSur & " THEN ")
             cSql.AppendLine(" ROUND(ZAN_SUR * TANKA,0) ")
             cSql.AppendLine(" ELSE ")
             cSql.AppendLine(" ROUND(ZAN_JUR * TANKA,0) ")
@@ -770,7 +770,7 @@ Module StockRebuilder
             cSql.AppendLine("WHERE")
             ' gTanaCalcZero rows are skipped here, so they keep the movement amount total from
             ' MakeWK_All even though their TANKA is 0.
-            cSql.AppendLine(" TANA_HOU <> " & gTanaCalcZero & " AND ")
+            cSql.AppendLine(" TANA_HOU <> " & FKDef.genmTanaHou.SoukoMovingAvg & " AND ")
             cSql.AppendLine(" KAISYA_CD = '" & gstrKaiCd & "'")
 
             Dim intRtn As Integer = gcnnMain.RunSql(cSql.ToString(), 0)
@@ -906,7 +906,7 @@ Module StockRebuilder
             cSql.AppendLine("M52.KAISYA_CD = R31.KAISYA_CD ")
             cSql.AppendLine("WHERE  ")
 
-            If gunyZAIKO_KJN = AppDefinitions.StockDateMode.HaitYmd Then
+            If gunyZAIKO_KJN = FKDef.genmZaikoKjn.HaitYmd Then
                 cSql.AppendLine("R31.INOUT_YMD >= '" & gunyZAIKO_KAISI_YMD & "' AND ")
                 cSql.AppendLine("R31.INOUT_YMD <= '" & m_DelSetlYmd & "' AND  ")
             Else
@@ -914,7 +914,7 @@ Module StockRebuilder
                 cSql.AppendLine("R31.DEN_YMD <= '" & m_DelSetlYmd & "' AND  ")
             End If
 
-            cSql.AppendLine("M52.LOT_FL = " & KbnDef.Lot_Kbn_Lot & " AND  ")
+            cSql.AppendLine("M52.LOT_FL = " & FKDef.genmLotFl.LOT & " AND  ")
             cSql.AppendLine("R31.KAISYA_CD ='" & gstrKaiCd & "' ")
             cSql.AppendLine("GROUP BY  ")
             cSql.AppendLine("R31.SOUKO_CD, ")
@@ -1334,7 +1334,7 @@ Module StockRebuilder
                 cSql.AppendLine("D32.KAISYA_CD = M52.KAISYA_CD ")
                 cSql.AppendLine("WHERE  ")
                 ' Candidates are only gTanaCalcSir items that have no D32_SIR_BD line at all.
-                cSql.AppendLine("M52.TANA_HOU = " & gTanaCalcSir & " AND  ")
+                cSql.AppendLine("M52.TANA_HOU = " & FKDef.genmTanaHou.LastSir & " AND  ")
                 cSql.AppendLine("M52.KAISYA_CD ='" & gstrKaiCd & "' ")
                 cSql.AppendLine(") AS A ")
                 cSql.AppendLine("WHERE  ")

@@ -6,16 +6,16 @@
 ''' </summary>
 Module VoucherDeleter
     Private m_dsDenpyo As DataSet
-    Private m_clsMit As EstimateRecord
-    Private m_clsJyu As OrderRecord
+    Private m_clsMit As CLS_D01_Mit
+    Private m_clsJyu As CLS_D06_Jyu
     Private m_clsUri As CLS_D11_Uri
-    Private m_clsHtu As PurchaseOrderRecord
-    Private m_clsSir As PurchaseRecord
-    Private m_clsNsk As StockMovementRecord
-    Private m_clsPrd As ProductionRecord
-    Private m_clsCut As DisconnectionRecord
-    Private m_clsNyk As ReceiptRecord
-    Private m_clsSha As PaymentRecord
+    Private m_clsHtu As CLS_D21_Htu
+    Private m_clsSir As CLS_D31_Sir
+    Private m_clsNsk As CLS_D41_Nsk
+    Private m_clsPrd As CLS_D61_Prd
+    Private m_clsCut As CLS_D63_Cut
+    Private m_clsNyk As CLS_D71_Nyk
+    Private m_clsSha As CLS_D81_Sha
 
     ''' <summary>
     ''' PI_DelDenpyo picks the voucher kind by its Japanese name. Returns 0 on success and -255
@@ -29,7 +29,7 @@ Module VoucherDeleter
         Try
             PO_ErrMsg = ""
             ' This timeout is a shared setting and remains 1800 after the call returns.
-            DatabaseDefinitions.C_sqlTimeout = 1800
+            Com01Def.C_sqlTimeout = 1800
 
             strSQL.Length = 0
             ' The work table is emptied for every company and kind before each run, so entries
@@ -160,7 +160,7 @@ Module VoucherDeleter
             "D08_JYU_SYUKKA",
             "R32_YUKO_SOUKO_HIN"}
         Try
-            m_clsJyu = New OrderRecord(gcnnMain)
+            m_clsJyu = New CLS_D06_Jyu(gcnnMain)
 
             'ワークに登録
             If InsertDelWK_Jyu(PO_ErrMsg) <> 0 Then Exit Function
@@ -211,7 +211,7 @@ Module VoucherDeleter
             "DR01_MIT_HD_LOG",
             "DR02_MIT_BD_LOG"}
         Try
-            m_clsMit = New EstimateRecord(gcnnMain)
+            m_clsMit = New CLS_D01_Mit(gcnnMain)
 
             'ワークに登録
             If InsertDelWK_Mit(PO_ErrMsg) <> 0 Then Exit Function
@@ -257,7 +257,7 @@ Module VoucherDeleter
             "D36_SIR_KESI",
             "R23_KESAI_YOTEI"}
         Try
-            m_clsSir = New PurchaseRecord(gcnnMain)
+            m_clsSir = New CLS_D31_Sir(gcnnMain)
 
             'ワークに登録
             If InsertDelWK_Sir(PO_ErrMsg) <> 0 Then Exit Function
@@ -314,7 +314,7 @@ Module VoucherDeleter
             "D23_HTU_NYUUKA",
             "R32_YUKO_SOUKO_HIN"}
         Try
-            m_clsHtu = New PurchaseOrderRecord(gcnnMain)
+            m_clsHtu = New CLS_D21_Htu(gcnnMain)
 
             'ワークに登録
             If InsertDelWK_Htu(PO_ErrMsg) <> 0 Then Exit Function
@@ -366,7 +366,7 @@ Module VoucherDeleter
             "DR42_NYUSYU_BD_LOG",
             "R31_SOUKO_HIN"}
         Try
-            m_clsNsk = New StockMovementRecord(gcnnMain)
+            m_clsNsk = New CLS_D41_Nsk(gcnnMain)
 
             'ワークに登録
             If InsertDelWK_Nsk(PO_ErrMsg) <> 0 Then Exit Function
@@ -414,7 +414,7 @@ Module VoucherDeleter
             "R31_SOUKO_HIN",
             "R32_YUKO_SOUKO_HIN"}
         Try
-            m_clsPrd = New ProductionRecord(gcnnMain)
+            m_clsPrd = New CLS_D61_Prd(gcnnMain)
 
             'ワークに登録
             If InsertDelWK_Prd(PO_ErrMsg) <> 0 Then Exit Function
@@ -452,7 +452,7 @@ Module VoucherDeleter
     End Function
     ''' <summary>
     ''' Cutting purge. After the row deletes it walks cut records up to the cut-off and passes each
-    ''' one's order to DisconnectionRecord for the R32 update and delete.
+    ''' one's order to CLS_D63_Cut for the R32 update and delete.
     ''' </summary>
     Private Function DelCUTData(ByRef PO_ErrMsg As String) As Integer
 
@@ -464,7 +464,7 @@ Module VoucherDeleter
             "DR63_CUT_LOG",
             "R31_SOUKO_HIN"}
 
-        Dim udtCut As DisconnectionRecord.gtypCut = Nothing
+        Dim udtCut As CLS_D63_Cut.gtypCut = Nothing
         Dim lstJyuMeiSeq As New List(Of Integer)
         Dim lstJyuMeiSeqSsu As New List(Of Integer)
         Dim rtn As Com01Def.Com01Err
@@ -472,7 +472,7 @@ Module VoucherDeleter
         Dim ds As DataSet = Nothing
 
         Try
-            m_clsCut = New DisconnectionRecord(gcnnMain)
+            m_clsCut = New CLS_D63_Cut(gcnnMain)
 
             'ワークに登録
             If InsertDelWK_Cut(PO_ErrMsg) <> 0 Then Exit Function
@@ -568,7 +568,7 @@ Module VoucherDeleter
 
     ''' <summary>
     ''' Receipt purge. After the row deletes, the receipts linked to each receipt up to the cut-off
-    ''' are deleted through ReceiptRecord.
+    ''' are deleted through CLS_D71_Nyk.
     ''' </summary>
     Private Function DelNykData(ByRef PO_ErrMsg As String) As Integer
 
@@ -588,7 +588,7 @@ Module VoucherDeleter
         Dim ds As DataSet = Nothing
 
         Try
-            m_clsNyk = New ReceiptRecord(gcnnMain)
+            m_clsNyk = New CLS_D71_Nyk(gcnnMain)
 
             'ワークに登録
             If InsertDelWK_Nyk(PO_ErrMsg) <> 0 Then Exit Function
@@ -642,7 +642,7 @@ Module VoucherDeleter
                         ' are reset before each receipt's number is set.
                         m_clsNyk.m_Joken.Initialize()
                         m_clsNyk.m_Joken.FuriOyaDataNo = CInt(ds.Tables(0).Rows(i).Item("DATA_NO"))
-                        Dim lstNykHd As New List(Of ReceiptRecord.gtypNykHd)
+                        Dim lstNykHd As New List(Of CLS_D71_Nyk.gtypNykHd)
                         ' Receipts listed under this DATA_NO as FuriOyaDataNo are fetched and then
                         ' deleted one at a time. A negative result from the fetch counts as
                         ' failure.
@@ -694,7 +694,7 @@ Module VoucherDeleter
             "R22_SIHA",
             "D36_SIR_KESI"}
         Try
-            m_clsSha = New PaymentRecord(gcnnMain)
+            m_clsSha = New CLS_D81_Sha(gcnnMain)
 
             'ワークに登録
             If InsertDelWK_Sha(PO_ErrMsg) <> 0 Then Exit Function
@@ -753,7 +753,7 @@ Module VoucherDeleter
 
             ' The cut-off is compared with HAIT_YMD or DEN_YMD depending on the stock date mode,
             ' the same choice InsertDelWK_Sir makes.
-            If gunyZAIKO_KJN = AppDefinitions.StockDateMode.HaitYmd Then
+            If gunyZAIKO_KJN = FKDef.genmZaikoKjn.HaitYmd Then
                 strSQL.AppendLine("HD.HAIT_YMD <= '" & SqlQuote(Com06_DDto99(m_DelSetlYmd)) & "' ")
             Else
                 strSQL.AppendLine("HD.DEN_YMD <= '" & SqlQuote(Com06_DDto99(m_DelSetlYmd)) & "' ")
@@ -902,7 +902,7 @@ Module VoucherDeleter
             ' As with sales, a header whose supplier has no M64 row fails this test and is never
             ' selected.
             strSQL.AppendLine("HD.SIME_YMD <= ZAN.ST_SHZN_YMD AND  ")
-            If gunyZAIKO_KJN = AppDefinitions.StockDateMode.HaitYmd Then
+            If gunyZAIKO_KJN = FKDef.genmZaikoKjn.HaitYmd Then
                 strSQL.AppendLine("HD.HAIT_YMD <= '" & SqlQuote(Com06_DDto99(m_DelSetlYmd)) & "' ")
             Else
                 strSQL.AppendLine("HD.DEN_YMD <= '" & SqlQuote(Com06_DDto99(m_DelSetlYmd)) & "' ")

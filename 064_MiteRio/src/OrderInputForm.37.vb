@@ -100,7 +100,7 @@ Partial Public Class OrderInputForm
             ' block, and RTN_OK is still returned.
             If pr_OneRowZaikoCalcInfo.SOUKO_CD = "" Then
                 pr_ErrMsg = "先に明細で倉庫を指定してください"
-                pr_RetCode = RTN_OK
+                pr_RetCode = Com01Def.C_OK
                 Exit Try
             End If
 
@@ -327,7 +327,7 @@ Partial Public Class OrderInputForm
             pr_Frm.Dispose()
             pr_Frm = Nothing
 
-            pr_RetCode = RTN_OK
+            pr_RetCode = Com01Def.C_OK
 
         Catch ex As Exception
             ' Frame 0 is this method, so the message names it. The return code stays -255 on an
@@ -487,7 +487,7 @@ CLEAR_END:
             '-----------------------------------------------------------------
             If SystemFlags.gunyWEB_REPORT_OPTION = Definitions.genmWebReportOption.Ari Then
                 'Azureへ接続
-                If MDL_FK30_WebReport.ConnectToWebReportDB(pr_ErrDetailMSG) <> RTN_OK Then
+                If MDL_FK30_WebReport.ConnectToWebReportDB(pr_ErrDetailMSG) <> Com01Def.C_OK Then
                     ' Exit Sub inside Try still runs the Finally block, so any error detail set by
                     ' the call is shown.
                     Exit Sub
@@ -497,7 +497,7 @@ CLEAR_END:
                 '   AZUREよりコンテナRootを選択する（通常参照にて使用）
                 '-----------------------------------------------------------------
                 'Azure情報取得
-                If MDL_FK30_WebReport.GetWRAzureInfo(pr_ErrDetailMSG) <> RTN_OK Then
+                If MDL_FK30_WebReport.GetWRAzureInfo(pr_ErrDetailMSG) <> Com01Def.C_OK Then
                     Exit Sub
                 End If
 
@@ -513,7 +513,7 @@ CLEAR_END:
                                                      m_JyuOld.JDATA_NO, _
                                                      MDL_FK30_WebReport.m_PgTableInfo.PG_NM, _
                                                      pr_WRChoboDsLIst, _
-                                                     pr_ErrDetailMSG, "1", "") <> RTN_OK Then
+                                                     pr_ErrDetailMSG, "1", "") <> Com01Def.C_OK Then
                     ' The lookup uses the order number of the stored data, so a document is only
                     ' found for an order that was already saved.
                     Exit Sub
@@ -523,7 +523,7 @@ CLEAR_END:
                 If pr_WRChoboDsLIst.Tables(0).Rows.Count <> 0 AndAlso CStr(pr_WRChoboDsLIst.Tables(0).Rows(0).Item("CHOBO_ID")).Trim <> "" Then
 
                     'デフォルト
-                    If (IniFileHelper.Com05_IniGet(SystemFlags.gstrMyPgIniFullPath, Me.Name, "DownloadDirNm", pr_WRChoboDefaultDir) = RTN_OK And pr_WRChoboDefaultDir <> "") Then
+                    If (IniFileHelper.Com05_IniGet(SystemFlags.gstrMyPgIniFullPath, Me.Name, "DownloadDirNm", pr_WRChoboDefaultDir) = Com01Def.C_OK And pr_WRChoboDefaultDir <> "") Then
                         ' The last used download folder is stored in the program INI under this
                         ' form's name. The temp folder is used when it is unset or empty.
                         pr_WRChoboDownDir = pr_WRChoboDefaultDir
@@ -534,7 +534,7 @@ CLEAR_END:
                     If MDL_FK30_WebReport.DownloadWRChobo("in", "", MDL_FK30_WebReport.m_PgTableInfo.PG_ID, _
                                                            pr_WRChoboDsLIst, _
                                                            pr_WRChoboDownDir, _
-                                                           pr_ErrDetailMSG) <> RTN_OK Then
+                                                           pr_ErrDetailMSG) <> Com01Def.C_OK Then
 
                         Exit Sub
                     End If

@@ -236,7 +236,7 @@ NextHandleCheck:
                             e.Handled = True
 
                             nRet = ShowLotZaikoBox(nMeiRow, blModCell, typLot, True, "", False)
-                            If blModCell = True AndAlso nRet = RTN_OK Then
+                            If blModCell = True AndAlso nRet = Com01Def.C_OK Then
                                 m_MeisaiInput_LotNo = typLot
 
                                 txtEditorStr_Cd.Text = m_MeisaiInput_LotNo.LOT_NO
@@ -271,7 +271,7 @@ NextHandleCheck:
                             ' This runs before nRet is checked, so it also runs when the lookup is
                             ' cancelled.
                             FK01.FK01_FncToTopGamen(Me.Handle, "")
-                            If nRet <> RTN_OK Then
+                            If nRet <> Com01Def.C_OK Then
                                 ' On cancel AlRetMsg is still empty, so nothing is shown.
                                 Exit Try
                             End If
@@ -280,10 +280,10 @@ NextHandleCheck:
                             nRet = SearchJMeiSeq_In_SpdRows(typJyuMeiOneRec.JDATA_NO, typJyuMeiOneRec.JMEI_SEQ, nMeiRow)
                             ' Both RTN_OK and 15 let the order line be read. Any other result
                             ' means the line is already used in another row.
-                            If nRet = 15 Or nRet = RTN_OK Then
+                            If nRet = 15 Or nRet = Com01Def.C_OK Then
                                 '受注黒伝票の読込
                                 nRet = Read_D07_JYU_BD_Misyukka(typJyuMeiOneRec.JDATA_NO, typJyuMeiOneRec.JMEI_SEQ, m_MeisaiInput_JLineNo, AlRetMsg)
-                                If nRet <> RTN_OK Then
+                                If nRet <> Com01Def.C_OK Then
                                     m_MeisaiInput_JLineNo.Initialize()
                                     ' A 15 from the read gets its own message. Other failures show
                                     ' the text the read put in AlRetMsg.
@@ -305,7 +305,7 @@ NextHandleCheck:
                                                              m_MeisaiInput_CutInfo, AlRetMsg, Nothing)
                                 Select Case nRet
                                     ' Result 15 from the cut read is accepted like RTN_OK.
-                                    Case RTN_OK, 15
+                                    Case Com01Def.C_OK, 15
                                         CellUpdateFromEditor(Nothing)
                                         txtEditorStr_Cd.Modified = False
                                     Case Else
@@ -316,7 +316,7 @@ NextHandleCheck:
                             Else
                                 'RTN_SEQ_EXIST又はRTN_SEQ_EXIST_M
                                 m_MeisaiInput_JLineNo.Initialize()
-                                If nRet = RTN_OK Then
+                                If nRet = Com01Def.C_OK Then
                                     MessageBox.Show("選択された受注行Noは既に他の行で入力済みのため、指定できません。", C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                                 End If
                             End If
@@ -340,7 +340,7 @@ NextHandleCheck:
                             ' before any branch changed it.
                             FK02.gusrFK02_HinCdTop = CopyJyuNo
                             nRet = FK02.FK02_Search_Hin(txtEditorStr_Cd.Text, True, FK02.FK02Siyokbn.SiyoOn, typHinKnskInitJoken.TokskCd, "", typHinKnskInitJoken.JigyouCd, 0, 0, 0, 0, 0, 0, 0)
-                            If nRet = RTN_OK Then
+                            If nRet = Com01Def.C_OK Then
                                 m_MeisaiInput_Hin = gusrFK02_Hin
                                 txtEditorStr_Cd.Text = FK02.gusrFK02_Hin.HIN_CD
 
@@ -364,7 +364,7 @@ NextHandleCheck:
                                 nRet = FK02.FK02_Search_Sirsk(txtEditorStr_Cd.Text, True, FK02.FK02Siyokbn.SiyoOn,
                                                               m_sKnskInitJigyouCd)
 
-                                If nRet = RTN_OK Then
+                                If nRet = Com01Def.C_OK Then
                                     m_MeisaiInput_Sirsk = gusrFK02_Sirsk
 
                                     txtEditorStr_Cd.Text = m_MeisaiInput_Sirsk.SIRSK_CD
@@ -383,7 +383,7 @@ NextHandleCheck:
                             e.Handled = True
 
                             nRet = ShowLotZaikoBox(nMeiRow, blModCell, typLot, False, "", False)
-                            If blModCell = True AndAlso nRet = RTN_OK Then
+                            If blModCell = True AndAlso nRet = Com01Def.C_OK Then
                                 m_MeisaiInput_LotNo = typLot
 
                                 txtEditorStr_Cd.Text = m_MeisaiInput_LotNo.LOT_NO
@@ -441,7 +441,7 @@ NextHandleCheck:
                             ' opens.
                             If txtEditorStr_Cd.Modified = True AndAlso txtEditorStr_Cd.Text <> "" Then
                                 nRet = FK02.FK02_Search_Hin(txtEditorStr_Cd.Text, False, FK02.FK02Siyokbn.SiyoOn, "", "", "", 0, 0, 0, 0, 0, 0, 0)
-                                If nRet = RTN_OK Then
+                                If nRet = Com01Def.C_OK Then
                                     m_MeisaiInput_Hin = gusrFK02_Hin
                                     txtEditorStr_Cd.Text = FK02.gusrFK02_Hin.HIN_CD
 
@@ -467,7 +467,7 @@ NextHandleCheck:
 
                                 FK02.gusrFK02_HinCdTop = CopyJyuNo
                                 nRet = FK02.FK02_Search_Hin(txtEditorStr_Cd.Text, True, FK02.FK02Siyokbn.SiyoOn, typHinKnskInitJoken.TokskCd, "", typHinKnskInitJoken.JigyouCd, 0, 0, 0, 0, 0, 0, 0)
-                                If nRet = RTN_OK Then
+                                If nRet = Com01Def.C_OK Then
                                     m_MeisaiInput_Hin = gusrFK02_Hin
                                     txtEditorStr_Cd.Text = FK02.gusrFK02_Hin.HIN_CD
 

@@ -15,6 +15,7 @@ Public Module FK08
         Public IsUseKakeRate As Boolean             '掛率使用？
         Public CanSelect As Boolean                 '選択可?
 
+        Public IsUseTkaKakeRate As Boolean
         Public Sub Initialize()
             Me.Kin = 0.0
             Me.IsUseKakeRate = False
@@ -86,6 +87,9 @@ Public Module FK08
         ''' when their table returns a row. KOUSYU_TNK and EXTRA_TNK are not set here and are filled
         ''' later by ShowUriTnkBox.
         ''' </summary>
+        Public TokskCd As String
+        Public TokskRm As String
+        Public IsUseTkaKakeRate As Boolean
         Public Sub InitializeForUri(ByVal PI_TankaKbn As String, ByVal PI_CutKbn As genmCutTnkKbn)
             Me.TnkType = FK08TnkType.Uri
             Me.ZeiType = FK08ZeiType.Nuki
@@ -302,6 +306,11 @@ Public Module FK08
     Public Enum FK08TnkType
         Uri
         Sir
+        Uri_Hanbai = 0
+        Uri_Rental_Ikkatu = 11
+        Uri_Rental_Hi = 12
+        Uri_Rental_Tuki = 13
+        Uri_Kihon = 14
     End Enum
 
 	''' <summary>内税・内消費税区分</summary>
@@ -475,7 +484,7 @@ Public Module FK08
             If PI_UriTnkArg.USE_LASTTANKA = True Then
 
                 '得意先商品別単価なら優先的に探す（納入先>納入先無し の順）
-                If PI_UriTnkArg.TOKHIN_TANKA_KBN >= genmTokhinTankaKbn.TokHin_NounyusakiNasi Then
+                If PI_UriTnkArg.TOKHIN_TANKA_KBN >= genmTokhinTankaKbn.TokHin Then
 
                     ' A blank delivery code skips the delivery-specific M56 read, and Trim treats
                     ' Nothing as "". The delivery row is tried before the blank-delivery row so
@@ -574,7 +583,7 @@ Public Module FK08
                 End If
             Else
                 '得意先商品別単価なら優先的に探す（納入先>納入先無し の順）
-                If PI_UriTnkArg.TOKHIN_TANKA_KBN >= genmTokhinTankaKbn.TokHin_NounyusakiNasi Then
+                If PI_UriTnkArg.TOKHIN_TANKA_KBN >= genmTokhinTankaKbn.TokHin Then
 
                     If (wIsGetTnk = False) _
                         And (Trim(PI_NounyuCd) <> "") Then
@@ -1172,7 +1181,7 @@ USE_LASTTANKA_EXIT:
                     End If
 
                     '得意先商品単価(納入先なし)を表示
-                    If PI_UriTnkArg.TOKHIN_TANKA_KBN >= genmTokhinTankaKbn.TokHin_NounyusakiNasi Then
+                    If PI_UriTnkArg.TOKHIN_TANKA_KBN >= genmTokhinTankaKbn.TokHin Then
 
                         ' The blank-delivery row is read before the delivery row, so a delivery
                         ' match can take the focus from it.
@@ -1282,7 +1291,7 @@ USE_LASTTANKA_EXIT:
                     End If
 
                     '得意先商品単価(納入先なし)を表示
-                    If PI_UriTnkArg.TOKHIN_TANKA_KBN >= genmTokhinTankaKbn.TokHin_NounyusakiNasi Then
+                    If PI_UriTnkArg.TOKHIN_TANKA_KBN >= genmTokhinTankaKbn.TokHin Then
 
                         Select Case Read_M56_T_N_HIN_SUR_TNK(PI_UriTnkArg.TOKSK_CD, Space(14), PI_HinCd, PI_TankaKbn, _
                                                              PI_UriSur, PI_UriJur, wM56, wErrorMsg)
@@ -2703,7 +2712,7 @@ USE_LASTTANKA_EXIT:
             For j = 0 To 2
                 ' With genmWariKbn.Down the extra value is added as an amount. Any other flag
                 ' treats it as a percent of the incoming PO_Tnk.
-                If wWariKbn(j) = genmWariKbn.Down Then
+                If wWariKbn(j) = genmWariKbn.Tanka Then
                     wCalcedTnk(j) = wExtTnk(j)
                 Else
                     ' In the percent case the extra value is first rounded to 0 digits with Down,

@@ -31,7 +31,7 @@ Partial Public Class FRM_D31_001
             m_SirOld.Initialize()
 
             'エラーチェック(２：追加時)
-            If (ErrCheck_Add_1(objFirstCtlInErr, strErrMsg) <> RTN_OK) Then
+            If (ErrCheck_Add_1(objFirstCtlInErr, strErrMsg) <> Com01Def.C_OK) Then
                 ' A failed check exits here. Finally moves focus to objFirstCtlInErr if it was set
                 ' and is enabled, otherwise to the next control in pnlHd.
                 Exit Sub
@@ -57,7 +57,7 @@ Partial Public Class FRM_D31_001
                 .Modified = False
             End With
             'デフォルト締年月日
-            If (FK01.FK01_CalcSimeYmd(txtDenYmd.Text, m_Sirsk.SIME_TYPE, m_SimeYmdChkArgs.SIME_YMD, m_SimeYmdChkArgs.KET_MD, strYmd10) = RTN_OK) Then
+            If (FK01.FK01_CalcSimeYmd(txtDenYmd.Text, m_Sirsk.SIME_TYPE, m_SimeYmdChkArgs.SIME_YMD, m_SimeYmdChkArgs.KET_MD, strYmd10) = Com01Def.C_OK) Then
                 txtSimeYmd.Text = strYmd10
             End If
             With txtSimeYmd
@@ -349,7 +349,7 @@ Partial Public Class FRM_D31_001
             End If
 
             '明細の各項目
-            If (SetSpdFromList(m_SirNew.Bd, strErrMsg) <> RTN_OK) Then
+            If (SetSpdFromList(m_SirNew.Bd, strErrMsg) <> Com01Def.C_OK) Then
                 Exit Sub
             End If
 
@@ -473,7 +473,7 @@ Partial Public Class FRM_D31_001
             End If
 
             'エラーチェック(３：修正時 or ５：削除時)
-            If (ErrCheck_Edit_1(objFirstCtlInErr, strErrMsg, False) <> RTN_OK) Then
+            If (ErrCheck_Edit_1(objFirstCtlInErr, strErrMsg, False) <> Com01Def.C_OK) Then
                 Exit Sub
             End If
 
@@ -618,13 +618,13 @@ Partial Public Class FRM_D31_001
                         ' Each failing web-report step exits with strErrMsg set. Finally then
                         ' re-enables the form and shows the message, and SubChangeMode is never
                         ' reached.
-                        If MDL_FK30_WebReport.ConnectToWebReportDB(strErrMsg) <> RTN_OK Then
+                        If MDL_FK30_WebReport.ConnectToWebReportDB(strErrMsg) <> Com01Def.C_OK Then
 
                             Exit Sub
                         End If
 
                         '1. Azureストレージへの書き込みする際必要な情報の取得。
-                        If MDL_FK30_WebReport.GetWRAzureInfo(strErrMsg) <> RTN_OK Then
+                        If MDL_FK30_WebReport.GetWRAzureInfo(strErrMsg) <> Com01Def.C_OK Then
                             Exit Sub
                         End If
 
@@ -633,7 +633,7 @@ Partial Public Class FRM_D31_001
 
                         If MDL_FK30_WebReport.GetWRChoboInfo("in", "", MDL_FK30_WebReport.m_PgTableInfo.PG_ID, CStr(.DATA_NO),
                                                              MDL_FK30_WebReport.m_PgTableInfo.PG_NM, data,
-                                                             strErrMsg, "1", "") <> RTN_OK Then
+                                                             strErrMsg, "1", "") <> Com01Def.C_OK Then
                             Exit Sub
                         End If
 
@@ -687,7 +687,7 @@ Partial Public Class FRM_D31_001
                 End If
 
                 '明細の各項目
-                If (SetSpdFromList(m_SirNew.Bd, strErrMsg) <> RTN_OK) Then
+                If (SetSpdFromList(m_SirNew.Bd, strErrMsg) <> Com01Def.C_OK) Then
                     Exit Sub
                 End If
 

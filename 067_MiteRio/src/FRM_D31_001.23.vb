@@ -347,7 +347,7 @@ Partial Public Class FRM_D31_001
             ' Slip-level tax is recalculated once, after every line has been added.
             CalcDenpyoZei(False)
 
-            intRtn = RTN_OK
+            intRtn = Com01Def.C_OK
         Catch ex As Exception
             ' The message includes the exception text plus this method's type and name.
             Dim sf As StackFrame = (New StackTrace()).GetFrame(0)
@@ -418,7 +418,7 @@ Partial Public Class FRM_D31_001
                 CalcDenpyoZei(False)
             End If
 
-            intRtn = RTN_OK
+            intRtn = Com01Def.C_OK
         Catch ex As Exception
             Dim sf As StackFrame = (New StackTrace()).GetFrame(0)
             PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod.ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
@@ -452,11 +452,11 @@ Partial Public Class FRM_D31_001
                 .CNTER_Sir = m_Sirsk.CNTER
 
                 ' If the closing date cannot be calculated, the previous SIME_YMD is kept.
-                If FK01_CalcSimeYmd(.DEN_YMD, m_Sirsk.SIME_TYPE, m_SimeYmdChkArgs.SIME_YMD, m_SimeYmdChkArgs.KET_MD, strWk) = RTN_OK Then
+                If FK01_CalcSimeYmd(.DEN_YMD, m_Sirsk.SIME_TYPE, m_SimeYmdChkArgs.SIME_YMD, m_SimeYmdChkArgs.KET_MD, strWk) = Com01Def.C_OK Then
                     .SIME_YMD = strWk
                 End If
 
-                If FK01.gunyINP_TAN_KBN = FK01.genmInpTanKbn.Login Then
+                If FK01.gunyINP_TAN_KBN = FKDef.genmInpTanKbn.Login Then
                     .TAN_CD = FK01.gstrInpMan
                 Else
                     .TAN_CD = Trim(m_Sirsk.EIG_TNT_CD)
@@ -521,7 +521,7 @@ Partial Public Class FRM_D31_001
 
             End With
 
-            intRtn = RTN_OK
+            intRtn = Com01Def.C_OK
 
         Catch ex As Exception
             Dim sf As StackFrame = (New StackTrace()).GetFrame(0)

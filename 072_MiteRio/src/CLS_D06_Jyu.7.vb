@@ -34,7 +34,7 @@ Partial Public Class CLS_D06_Jyu
         Dim objCom As Com01Def.Com01Err     'Com01Err定義値
         Dim iRetUpdate As Integer           '更新結果
 
-        Update_D07_JYU_BD_NrmLine = FK01.FUNCTION_ERR
+        Update_D07_JYU_BD_NrmLine = Com01Def.FUNCTION_UNDEF_ERR_CODE
         Dim SQL As New StringBuilder
 
         Try
@@ -134,7 +134,7 @@ Partial Public Class CLS_D06_Jyu
                     Exit Try
             End Select
 
-            Update_D07_JYU_BD_NrmLine = FK01.FUNCTION_OK
+            Update_D07_JYU_BD_NrmLine = Com01Def.FUNCTION_NORMAL_CODE
 
         Catch ex As Exception
             Dim currentMethod As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
@@ -168,7 +168,7 @@ Partial Public Class CLS_D06_Jyu
         Dim objCom As Com01Def.Com01Err     'Com01Err定義値
         Dim iRetUpdate As Integer           '更新結果
 
-        Update_D07_JYU_BD_SubLine = FK01.FUNCTION_ERR
+        Update_D07_JYU_BD_SubLine = Com01Def.FUNCTION_UNDEF_ERR_CODE
         Dim SQL As New StringBuilder
 
         Try
@@ -268,7 +268,7 @@ Partial Public Class CLS_D06_Jyu
                     Exit Try
             End Select
 
-            Update_D07_JYU_BD_SubLine = FK01.FUNCTION_OK
+            Update_D07_JYU_BD_SubLine = Com01Def.FUNCTION_NORMAL_CODE
 
         Catch ex As Exception
             Dim currentMethod As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
@@ -294,7 +294,7 @@ Partial Public Class CLS_D06_Jyu
         Dim objCom As Com01Def.Com01Err     'Com01Err定義値
         Dim iRetUpdate As Integer           '更新結果
 
-        Update_D07_JYU_BD_AllMinou = FK01.FUNCTION_ERR
+        Update_D07_JYU_BD_AllMinou = Com01Def.FUNCTION_UNDEF_ERR_CODE
         Dim SQL As New StringBuilder
 
         Try
@@ -336,7 +336,7 @@ Partial Public Class CLS_D06_Jyu
             End Select
 
 
-            Update_D07_JYU_BD_AllMinou = FK01.FUNCTION_OK
+            Update_D07_JYU_BD_AllMinou = Com01Def.FUNCTION_NORMAL_CODE
 
         Catch ex As Exception
             Dim currentMethod As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
@@ -369,7 +369,7 @@ Partial Public Class CLS_D06_Jyu
         Dim objCom As Com01Def.Com01Err     'Com01Err定義値
         Dim iRetUpdate As Integer           '更新結果
 
-        Delete_D07_JYU_BD = FK01.FUNCTION_ERR
+        Delete_D07_JYU_BD = Com01Def.FUNCTION_UNDEF_ERR_CODE
 
         Try
             PO_ErrMsg = ""
@@ -428,7 +428,7 @@ Partial Public Class CLS_D06_Jyu
                     Exit Try
             End Select
 
-            Delete_D07_JYU_BD = FK01.FUNCTION_OK
+            Delete_D07_JYU_BD = Com01Def.FUNCTION_NORMAL_CODE
 
         Catch ex As Exception
             Dim currentMethod As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
@@ -454,7 +454,7 @@ Partial Public Class CLS_D06_Jyu
         Dim objCom As Com01Def.Com01Err     'Com01Err定義値
         Dim iRetUpdate As Integer           '更新結果
 
-        Delete_D17_CAR_RENT_All = FK01.FUNCTION_ERR
+        Delete_D17_CAR_RENT_All = Com01Def.FUNCTION_UNDEF_ERR_CODE
 
         Try
             PO_ErrMsg = ""
@@ -485,7 +485,7 @@ Partial Public Class CLS_D06_Jyu
                     Exit Try
             End Select
 
-            Delete_D17_CAR_RENT_All = FK01.FUNCTION_OK
+            Delete_D17_CAR_RENT_All = Com01Def.FUNCTION_NORMAL_CODE
 
         Catch ex As Exception
             Dim currentMethod As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)

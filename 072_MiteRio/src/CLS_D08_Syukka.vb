@@ -550,7 +550,7 @@ Public Class CLS_D08_Syukka
             End If
 
             If .blnRentalOnly = True Then
-                sbWhere.AppendLine(" ISNULL(M62.HIN_SYU_BNR, " & genmHinSyuBnr.Hanbai & ") >= " & genmHinSyuBnr.Recycling & " AND ")
+                sbWhere.AppendLine(" ISNULL(M62.HIN_SYU_BNR, " & genmHinSyuBnr.Hanbai & ") >= " & genmHinSyuBnr.Rent_Ikkatu & " AND ")
             End If
 
             If .Inpman <> "" Then
@@ -580,8 +580,8 @@ Public Class CLS_D08_Syukka
             sbWhere.AppendLine(" ISNULL(D06.HAIT_TIME, '') AS D06_HAIT_TIME, ")
             sbWhere.AppendLine(" ISNULL(D06.TOKSK_TNO, '') AS D06_TOKSK_TNO, ")
             sbWhere.AppendLine(" ISNULL(D06.GOTANTOU, '') AS D06_GOTANTOU, ")
-            sbWhere.AppendLine(" ISNULL(D06.GENKAKE_FL, " & FKDef.genmGenKakeFl.KakeaGetu & ") AS D06_GENKAKE_FL, ")
-            sbWhere.AppendLine(" ISNULL(D06.TAX_PROC_FL, " & FKDef.genmTaxProcFl.Soto & ") AS D06_TAX_PROC_FL, ")
+            sbWhere.AppendLine(" ISNULL(D06.GENKAKE_FL, " & FKDef.genmGenKakeFl.Kake & ") AS D06_GENKAKE_FL, ")
+            sbWhere.AppendLine(" ISNULL(D06.TAX_PROC_FL, " & FKDef.genmTaxProcFl.SeiqSoto & ") AS D06_TAX_PROC_FL, ")
             sbWhere.AppendLine(" ISNULL(D06.TAN_CD, '') AS D06_TAN_CD, ")
             sbWhere.AppendLine(" ISNULL(D06.BUKA_CD, '') AS D06_BUKA_CD, ")
             sbWhere.AppendLine(" ISNULL(D06.JIGYOU_CD, '') AS D06_JIGYOU_CD, ")
@@ -617,7 +617,7 @@ Public Class CLS_D08_Syukka
             sbWhere.AppendLine(" LEFT JOIN D07_JYU_BD AS D07 ON ")
             sbWhere.AppendLine("  (D07.JDATA_NO = D08.JDATA_NO AND ")
             sbWhere.AppendLine("   D07.JMEI_SEQ = D08.JMEI_SEQ AND ")
-            sbWhere.AppendLine("   D07.GYO_SYU_FL = " & FKDef.genmGyoSyuFl.Syohin & " AND ")
+            sbWhere.AppendLine("   D07.GYO_SYU_FL = " & FKDef.genmGyoSyuFl.NrmLine & " AND ")
             sbWhere.AppendLine("   D07.KAISYA_CD = '" & gstrKaiCd & "') ")
             sbWhere.AppendLine(" LEFT JOIN M52_HIN AS M52 ON ")
             sbWhere.AppendLine("  (D08.HIN_CD = M52.HIN_CD AND ")
@@ -733,7 +733,7 @@ Public Class CLS_D08_Syukka
             End If
 
             If .blnRentalOnly = True Then
-                sbWhere.AppendLine(" ISNULL(M62.HIN_SYU_BNR, " & genmHinSyuBnr.Hanbai & ") >= " & genmHinSyuBnr.Recycling & " AND ")
+                sbWhere.AppendLine(" ISNULL(M62.HIN_SYU_BNR, " & genmHinSyuBnr.Hanbai & ") >= " & genmHinSyuBnr.Rent_Ikkatu & " AND ")
             End If
 
             If .Inpman <> "" Then
@@ -765,8 +765,8 @@ Public Class CLS_D08_Syukka
             sbWhere.AppendLine(" ISNULL(D06.HAIT_TIME, '') AS D06_HAIT_TIME, ")
             sbWhere.AppendLine(" ISNULL(D06.TOKSK_TNO, '') AS D06_TOKSK_TNO, ")
             sbWhere.AppendLine(" ISNULL(D06.GOTANTOU, '') AS D06_GOTANTOU, ")
-            sbWhere.AppendLine(" ISNULL(D06.GENKAKE_FL, " & FKDef.genmGenKakeFl.KakeaGetu & ") AS D06_GENKAKE_FL, ")
-            sbWhere.AppendLine(" ISNULL(D06.TAX_PROC_FL, " & FKDef.genmTaxProcFl.Soto & ") AS D06_TAX_PROC_FL, ")
+            sbWhere.AppendLine(" ISNULL(D06.GENKAKE_FL, " & FKDef.genmGenKakeFl.Kake & ") AS D06_GENKAKE_FL, ")
+            sbWhere.AppendLine(" ISNULL(D06.TAX_PROC_FL, " & FKDef.genmTaxProcFl.SeiqSoto & ") AS D06_TAX_PROC_FL, ")
             sbWhere.AppendLine(" ISNULL(D06.TAN_CD, '') AS D06_TAN_CD, ")
             sbWhere.AppendLine(" ISNULL(D06.BUKA_CD, '') AS D06_BUKA_CD, ")
             sbWhere.AppendLine(" ISNULL(D06.JIGYOU_CD, '') AS D06_JIGYOU_CD, ")
@@ -802,7 +802,7 @@ Public Class CLS_D08_Syukka
             sbWhere.AppendLine(" LEFT JOIN D07_JYU_BD AS D07 ON ")
             sbWhere.AppendLine("  (D07.JDATA_NO = D08.JDATA_NO AND ")
             sbWhere.AppendLine("   D07.JMEI_SEQ = D08.JMEI_SEQ AND ")
-            sbWhere.AppendLine("   D07.GYO_SYU_FL = " & FKDef.genmGyoSyuFl.Syohin & " AND ")
+            sbWhere.AppendLine("   D07.GYO_SYU_FL = " & FKDef.genmGyoSyuFl.NrmLine & " AND ")
             sbWhere.AppendLine("   D07.KAISYA_CD = '" & gstrKaiCd & "') ")
 
 
@@ -1260,7 +1260,7 @@ Public Class CLS_D08_Syukka
             sbSql.Length = 0
             sbSql.AppendLine("UPDATE D08_SYUKKA ")
             sbSql.AppendLine("SET ")
-            sbSql.AppendLine(" HEN_SUMI_FL = (CASE WHEN (SYUKKA_SUR = HEN_SUMI_SUR) THEN " & FKDef.genmSyukkaFl.Zumi & " ELSE " & FKDef.genmSyukkaFl.Mi & " END)")
+            sbSql.AppendLine(" HEN_SUMI_FL = (CASE WHEN (SYUKKA_SUR = HEN_SUMI_SUR) THEN " & FKDef.genmSyukkaFl.All & " ELSE " & FKDef.genmSyukkaFl.Mi & " END)")
             sbSql.AppendLine("WHERE  ")
             sbSql.AppendLine(" SYUKKA_DATA_NO IN (" & PI_SyukkaDataNoCsv & ") AND ")
             sbSql.AppendLine(" KAISYA_CD = '" & gstrKaiCd & "' ")
@@ -1283,7 +1283,7 @@ Public Class CLS_D08_Syukka
             sbSql.Length = 0
             sbSql.AppendLine("UPDATE D08 ")
             sbSql.AppendLine("SET ")
-            sbSql.AppendLine(" HEN_SUMI_YMD = (CASE WHEN (HEN_SUMI_FL = " & FKDef.genmSyukkaFl.Zumi & ") THEN ISNULL(D13.HENK_YMD,'') ELSE '' END) ")
+            sbSql.AppendLine(" HEN_SUMI_YMD = (CASE WHEN (HEN_SUMI_FL = " & FKDef.genmSyukkaFl.All & ") THEN ISNULL(D13.HENK_YMD,'') ELSE '' END) ")
             sbSql.AppendLine("FROM  ")
             sbSql.AppendLine(" D08_SYUKKA AS D08  ")
             sbSql.AppendLine("LEFT JOIN (  ")
@@ -1483,12 +1483,12 @@ Public Class CLS_D08_Syukka
             strSql += "M62.HIN_SYU_CD = D08.HIN_SYU_CD AND "
             strSql += "M62.KAISYA_CD = D08.KAISYA_CD "
             strSql += "WHERE "
-            strSql += " M62.HIN_SYU_BNR NOT IN (" & genmHinSyuBnr.Tyokusetsu & "," & genmHinSyuBnr.HikiTori & "," & genmHinSyuBnr.Tenkai & ") AND "
+            strSql += " M62.HIN_SYU_BNR NOT IN (" & genmHinSyuBnr.Rent_Higime & "," & genmHinSyuBnr.Rent_TukigimeOnly & "," & genmHinSyuBnr.Rent_TukigimeHiwariNew & ") AND "
             Select Case PI_SyukkaDeleteFl
                 Case enmAraikaeTaisyoFl.HanbaiOnly
-                    strSql += " M62.HIN_SYU_BNR NOT IN (" & genmHinSyuBnr.Recycling & "," & 102 & ") AND "
+                    strSql += " M62.HIN_SYU_BNR NOT IN (" & genmHinSyuBnr.Rent_Ikkatu & "," & 102 & ") AND "
                 Case enmAraikaeTaisyoFl.RentalOnly
-                    strSql += " M62.HIN_SYU_BNR NOT IN (" & genmHinSyuBnr.Hanbai & "," & genmHinSyuBnr.NaibuIdou & "," & genmHinSyuBnr.Rental & ") AND "
+                    strSql += " M62.HIN_SYU_BNR NOT IN (" & genmHinSyuBnr.Hanbai & "," & genmHinSyuBnr.Seibi & "," & genmHinSyuBnr.Messon & ") AND "
                 Case enmAraikaeTaisyoFl.All
             End Select
 
@@ -1849,12 +1849,12 @@ Public Class CLS_D08_Syukka
             sbSql.AppendLine("  M62.HIN_SYU_CD = D08.HIN_SYU_CD AND ")
             sbSql.AppendLine("  M62.KAISYA_CD = D08.KAISYA_CD ")
             sbSql.AppendLine("WHERE ")
-            sbSql.AppendLine(" M62.HIN_SYU_BNR NOT IN (" & genmHinSyuBnr.Tyokusetsu & "," & genmHinSyuBnr.HikiTori & "," & genmHinSyuBnr.Tenkai & ") AND ")
+            sbSql.AppendLine(" M62.HIN_SYU_BNR NOT IN (" & genmHinSyuBnr.Rent_Higime & "," & genmHinSyuBnr.Rent_TukigimeOnly & "," & genmHinSyuBnr.Rent_TukigimeHiwariNew & ") AND ")
             Select Case PI_SyukkaDeleteFl
                 Case enmAraikaeTaisyoFl.HanbaiOnly
-                    sbSql.AppendLine(" M62.HIN_SYU_BNR NOT IN (" & genmHinSyuBnr.Recycling & "," & 102 & ") AND ")
+                    sbSql.AppendLine(" M62.HIN_SYU_BNR NOT IN (" & genmHinSyuBnr.Rent_Ikkatu & "," & 102 & ") AND ")
                 Case enmAraikaeTaisyoFl.RentalOnly
-                    sbSql.AppendLine(" M62.HIN_SYU_BNR NOT IN (" & genmHinSyuBnr.Hanbai & "," & genmHinSyuBnr.NaibuIdou & "," & genmHinSyuBnr.Rental & ") AND ")
+                    sbSql.AppendLine(" M62.HIN_SYU_BNR NOT IN (" & genmHinSyuBnr.Hanbai & "," & genmHinSyuBnr.Seibi & "," & genmHinSyuBnr.Messon & ") AND ")
                 Case enmAraikaeTaisyoFl.All
 
             End Select

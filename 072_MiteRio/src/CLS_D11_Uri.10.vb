@@ -107,7 +107,7 @@ Partial Public Class CLS_D11_Uri
             Sql.AppendLine(" " & PI_BdStruct.LINE_NO & ", ")
             ' This routine always writes the normal-line flag; lines with any other flag are
             ' written by Insert_D12_URI_BD_SubLine.
-            Sql.AppendLine(" " & CInt(genmGyoSyuFl.Nrm) & ", ")
+            Sql.AppendLine(" " & CInt(genmGyoSyuFl.NrmLine) & ", ")
             Sql.AppendLine(" '" & Replace(PI_BdStruct.DENKU_CD, "'", "''") & "', ")
             Sql.AppendLine(" " & PI_BdStruct.JDATA_NO & ", ")
             ' Trimmed, then right-aligned to 9 characters with leading spaces, e.g. "123" becomes
@@ -176,13 +176,13 @@ Partial Public Class CLS_D11_Uri
                 ' The message names the data number, MEI_SEQ and the line-kind flag so the user
                 ' can find the row that was refused.
                 PO_ErrMsg = "既に同じ主キーをもつデータが登録されているため、登録できませんでした。" & vbCrLf & _
-                    "(売上データボディ　データNo[" & PI_DataNo & "]　明細SEQ[" & PI_BdStruct.MEI_SEQ & "]　行種類フラグ[" & CInt(genmGyoSyuFl.Nrm) & "])"
+                    "(売上データボディ　データNo[" & PI_DataNo & "]　明細SEQ[" & PI_BdStruct.MEI_SEQ & "]　行種類フラグ[" & CInt(genmGyoSyuFl.NrmLine) & "])"
             ElseIf cErr = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他で処理中のため、追加処理ができませんでした。" & vbCrLf & _
-                    "(売上データボディ　データNo[" & PI_DataNo & "]　明細SEQ[" & PI_BdStruct.MEI_SEQ & "]　行種類フラグ[" & CInt(genmGyoSyuFl.Nrm) & "])"
+                    "(売上データボディ　データNo[" & PI_DataNo & "]　明細SEQ[" & PI_BdStruct.MEI_SEQ & "]　行種類フラグ[" & CInt(genmGyoSyuFl.NrmLine) & "])"
             ElseIf cErr <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "売上データボディの追加に失敗しました。" & vbCrLf & _
-                    "(売上データボディ　データNo[" & PI_DataNo & "]　明細SEQ[" & PI_BdStruct.MEI_SEQ & "]　行種類フラグ[" & CInt(genmGyoSyuFl.Nrm) & "])"
+                    "(売上データボディ　データNo[" & PI_DataNo & "]　明細SEQ[" & PI_BdStruct.MEI_SEQ & "]　行種類フラグ[" & CInt(genmGyoSyuFl.NrmLine) & "])"
             Else
                 ret = 0
             End If

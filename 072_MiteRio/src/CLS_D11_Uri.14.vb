@@ -553,7 +553,7 @@ Partial Public Class CLS_D11_Uri
 
                             ' Lines already carrying another update flag keep it. Only unflagged
                             ' lines are raised to Upd.
-                            If .KousinSiji = enmKouSiji.None Then
+                            If .KousinSiji = enmKouSiji.Skip Then
                                 .KousinSiji = enmKouSiji.Upd
                             End If
                         End With
@@ -576,7 +576,7 @@ Partial Public Class CLS_D11_Uri
                             Dim taxBd As gtypUriBd = PI_UriHd.Bd.Item(I)
                             With taxBd
                                 .IKKATUZEI = uzeiDen
-                                If .KousinSiji = enmKouSiji.None Then
+                                If .KousinSiji = enmKouSiji.Skip Then
                                     .KousinSiji = enmKouSiji.Upd
                                 End If
                             End With

@@ -206,6 +206,62 @@ Partial Public Class CLS_D11_Uri
         Public GenTnk_LastSir As Decimal
         Public GenTnk_SoukoAvg As Decimal
 
+        Public LOT_RENBAN As Integer                        'Ｌｏｔ連番(9)
+        Public LOT_NO As String                             'Ｌｏｔ№(X14)
+        Public SUNPOU_1 As Decimal                          '寸法１(S9.3)
+        Public SUNPOU_2 As Decimal                          '寸法２(S9.3)
+        Public SUNPOU_3 As Decimal                          '寸法３(S9.3)
+        Public SUNPOU_4 As Decimal                          '寸法４(S9.3)
+        Public KOUSA_1_P As Decimal                         '公差１(+)(S9.3)
+        Public KOUSA_1_N As Decimal                         '公差１(-)(S9.3)
+        Public KOUSA_2_P As Decimal                         '公差２(+)(S9.3)
+        Public KOUSA_2_N As Decimal                         '公差２(-)(S9.3)
+        Public KOUSA_3_P As Decimal                         '公差３(+)(S9.3)
+        Public KOUSA_3_N As Decimal                         '公差３(-)(S9.3)
+        Public KOUSA_4_P As Decimal                         '公差４(+)(S9.3)
+        Public KOUSA_4_N As Decimal                         '公差４(-)(S9.3)
+        Public KOUSEIHIN_FL As FKDef.genmKanseihinFl        '構成品区分(X01)
+        Public SET_OYAKO_FL As FKDef.genmSetOyakoFl         'セット親子フラグ(X01)
+        Public CUT_KBN As FKDef.genmCutTnkKbn               '寸単価区分(9)
+        Public TANKA_KBN As String                          '単価区分(X01)
+        Public G_TANKA_KBN As String                        '原単価区分(X01)
+        Public TANI_JUR As Decimal                          '単位重量(S9.2)
+        Public URI_NAGASA As Decimal                        '売上長さ(S9.2)
+        Public INSU As Decimal                              '員数(9)
+        Public SUR_TANI_NM As String                        '数量単位名(X04)
+        Public JUR As Decimal                               '重量(9.2)
+        Public SUR_GENTANKA_ZEIOFF As Decimal               '数量に対する原単価(税対象外)(9.2)
+        Public JUR_GENTANKA_ZEIOFF As Decimal               '重量に対する原単価(税対象外)(9.2)
+        Public NOUKI_YMD As String                          '納期(X08)
+        Public SIR_DATA_NO As Integer                       '仕入データNo(9)
+        Public SEI_DATA_NO As Integer                       '請求データNo(9)
+        Public CHOKUSO_FL As Integer                        '直送フラグ(Z01)
+        Public JyuInsu As Decimal                           '受注員数(9)
+        Public JyuJur As Decimal                            '受注重量(9.2)
+        Public JyuNagasa As Decimal                         '受注長さ(9.2)
+        Public SyukkaInsu_Other As Decimal                  '出荷員数_他(9)
+        Public SyukkaJur_Other As Decimal                   '出荷重量_他(9.2)
+        Public SyukkaNagasa_Other As Decimal                '出荷長さ_他(9.2)
+        Public SyukkaKin_Other As Decimal                   '出荷金額_他(9.2)
+        Public TANKA_UPD_FL As FKDef.genmTankaUpdFl         '単価更新フラグ(X01)
+        Public Sou_JIGYOU_CD As String                      '事業種ｺｰﾄﾞ（倉庫Mより）
+        Public Hin_JUR_HSU_FL As FKDef.genmJurHsuFl         '重量端数処理(出荷区分)(X01)
+        Public Hin_LOT_FL As FKDef.genmLotFl                'Ｌｏｔ管理区分(X01)
+        Public Hin_SUR_HGEN_TNK_NUKI As Decimal             '数量按分単価(S９.2)
+        Public Hin_JUR_HGEN_TNK_NUKI As Decimal             '重量按分単価(S９.2)
+        Public Hin_SUR_ZAI_TNK As Decimal                   '数量在庫単価(S９.2)
+        Public Hin_JUR_ZAI_TNK As Decimal                   '重量在庫単価(S９.2)
+        Public Hin_SUR_KANRI_KBN As FKDef.genmSurKanriKbn   '数量管理区分(X01)
+        Public Hin_KNG_HSU_FL As FKDef.genmKngHsuFl         '金額端数区分(X01)
+        Public Hin_KOUSYU_CD As String                      '工種ｺｰﾄﾞ(X04)
+        Public Hin_KEIJOU_CD As String                      '計上ｺｰﾄﾞ(X04)
+        Public Kei_JUR_KEI_FL As FKDef.genmJurKeiFl         '重量計上フラグ(X01)
+        Public Kou_HIJYU As Decimal                         '鋼材比重(S9.3)
+        Public Hyo_METUKE As Decimal                        '表面目付(S9.2)
+        Public SurGenTnk_Standard As Decimal                '数量原単価_標準(9.2)
+        Public JurGenTnk_Standard As Decimal                '重量原単価_標準(9.2)
+        Public SurZaikoTnk As Decimal                       '数量在庫単価(9.2)
+        Public JurZaikoTnk As Decimal                       '重量在庫単価(9.2)
         Public Sub Initialize()
             DelChk = False
             MEI_SEQ = 0
@@ -401,7 +457,7 @@ Partial Public Class CLS_D11_Uri
 
             dsData = New DataSet
             udtErr = FK01.gcnnMain.ExecuteAdapter(strSQL, dsData, "")
-            If udtErr <> FKDef.cFRW_ERR_SYORI_OK Then
+            If udtErr <> Com01Def.C_OK Then
                 If udtErr = Com01Def.Com01Err.Inv Then
                     lngRtn = 15
                     Return lngRtn
@@ -410,7 +466,7 @@ Partial Public Class CLS_D11_Uri
                 Return lngRtn
             End If
 
-            lngRtn = FKDef.cFRW_ERR_SYORI_OK
+            lngRtn = Com01Def.C_OK
 
         Catch ex As Exception
             Dim st As StackFrame = (New StackTrace).GetFrame(0)
@@ -481,7 +537,7 @@ Partial Public Class CLS_D11_Uri
             Next
 
 
-            If Not m_Com01.BeginTrans = FKDef.cFRW_ERR_SYORI_OK Then
+            If Not m_Com01.BeginTrans = Com01Def.C_OK Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Return lngRtn
             End If
@@ -500,7 +556,7 @@ Partial Public Class CLS_D11_Uri
                 If lngLockRtn = -150 OrElse lngLockRtn = -100 Then
                     lngRtn = lngLockRtn
                     Return lngRtn
-                ElseIf lngLockRtn <> FKDef.cFRW_ERR_SYORI_OK Then
+                ElseIf lngLockRtn <> Com01Def.C_OK Then
                     Return lngRtn
                 End If
 
@@ -520,7 +576,7 @@ Partial Public Class CLS_D11_Uri
                                                                               , PI_MntYmd _
                                                                               , PO_ErrMsg)
 
-                        If tmpRtn <> FKDef.cFRW_ERR_SYORI_OK Then Return lngRtn
+                        If tmpRtn <> Com01Def.C_OK Then Return lngRtn
 
                     End If
 
@@ -535,32 +591,32 @@ Partial Public Class CLS_D11_Uri
                     If lockRtn = -150 OrElse lockRtn = -100 Then
                         lngRtn = lockRtn
                         Return lngRtn
-                    ElseIf lockRtn <> FKDef.cFRW_ERR_SYORI_OK Then
+                    ElseIf lockRtn <> Com01Def.C_OK Then
                         Return lngRtn
                     End If
                 End With
 
                 '消費税一覧ヘッダ
                 lngSubRtn = Me.Update_D11_URI_HD(PI_UriLst.Item(intUri), PI_MntYmd, PO_ErrMsg)
-                If lngSubRtn <> FKDef.cFRW_ERR_SYORI_OK Then
+                If lngSubRtn <> Com01Def.C_OK Then
                     Return lngRtn
                 End If
 
                 '消費税一覧入金データ
                 lngSubRtn = Me.Delete_R11_URINYUKN(PI_UriLst.Item(intUri).KAISYA_CD, PI_UriLst.Item(intUri).DATA_NO, False, PO_ErrMsg)
-                If lngSubRtn <> FKDef.cFRW_ERR_SYORI_OK Then
+                If lngSubRtn <> Com01Def.C_OK Then
                     Return lngRtn
                 End If
 
                 '消費税一覧請求データ
                 lngSubRtn = Me.Delete_R12_SEIQ(PI_UriLst.Item(intUri).KAISYA_CD, PI_UriLst.Item(intUri).DATA_NO, False, PO_ErrMsg)
-                If lngSubRtn <> FKDef.cFRW_ERR_SYORI_OK Then
+                If lngSubRtn <> Com01Def.C_OK Then
                     Return lngRtn
                 End If
 
                 '売上起因荷物履歴データ
                 lngSubRtn = Me.Delete_R31_SOUKO_HIN_UriStart(PI_UriLst.Item(intUri).KAISYA_CD, PI_UriLst.Item(intUri).DATA_NO, PO_ErrMsg)
-                If lngSubRtn <> FKDef.cFRW_ERR_SYORI_OK Then
+                If lngSubRtn <> Com01Def.C_OK Then
                     Return lngRtn
                 End If
 
@@ -570,7 +626,7 @@ Partial Public Class CLS_D11_Uri
                     If .AutoMake_KaisyuYoteiData <> 0 Then
 
                         lngSubRtn = Me.Delete_R13_KAISYU_YOTEI(.KAISYA_CD, .DATA_NO, PO_ErrMsg)
-                        If lngSubRtn <> FKDef.cFRW_ERR_SYORI_OK Then
+                        If lngSubRtn <> Com01Def.C_OK Then
                             Return lngRtn
                         End If
 
@@ -594,7 +650,7 @@ Partial Public Class CLS_D11_Uri
                                                                          , PO_ErrMsg)
                             End With
 
-                            If lngSubRtn <> FKDef.cFRW_ERR_SYORI_OK Then
+                            If lngSubRtn <> Com01Def.C_OK Then
                                 Return lngRtn
                             End If
 
@@ -612,7 +668,7 @@ Partial Public Class CLS_D11_Uri
                                                                              , PO_ErrMsg)
                                 End With
 
-                                If lngSubRtn <> FKDef.cFRW_ERR_SYORI_OK Then
+                                If lngSubRtn <> Com01Def.C_OK Then
                                     Return lngRtn
                                 End If
 
@@ -635,7 +691,7 @@ Partial Public Class CLS_D11_Uri
                                                     , PI_MntYmd _
                                                     , PO_ErrMsg)
                 End With
-                If lngSubRtn <> FKDef.cFRW_ERR_SYORI_OK Then
+                If lngSubRtn <> Com01Def.C_OK Then
                     Return lngRtn
                 End If
                 '消費税一覧請求データ
@@ -646,7 +702,7 @@ Partial Public Class CLS_D11_Uri
                                                     , PI_MntYmd _
                                                     , PO_ErrMsg)
                     End With
-                    If lngSubRtn <> FKDef.cFRW_ERR_SYORI_OK Then
+                    If lngSubRtn <> Com01Def.C_OK Then
                         Return lngRtn
                     End If
                 End If
@@ -658,7 +714,7 @@ Partial Public Class CLS_D11_Uri
                                                               , PI_MntYmd _
                                                               , PO_ErrMsg)
                 End With
-                If lngSubRtn <> FKDef.cFRW_ERR_SYORI_OK Then
+                If lngSubRtn <> Com01Def.C_OK Then
                     Return lngRtn
                 End If
 
@@ -678,7 +734,7 @@ Partial Public Class CLS_D11_Uri
                                                                  , 0D _
                                                                   )
                     End With
-                    If lngSubRtn <> FKDef.cFRW_ERR_SYORI_OK Then
+                    If lngSubRtn <> Com01Def.C_OK Then
                         Return lngRtn
                     End If
 
@@ -695,7 +751,7 @@ Partial Public Class CLS_D11_Uri
                                                           , FKDef.genmLogKbn.Update _
                                                           , PI_MntYmd _
                                                           , PO_ErrMsg)
-                    If lngSubRtn <> FKDef.cFRW_ERR_SYORI_OK Then
+                    If lngSubRtn <> Com01Def.C_OK Then
                         Return lngRtn
                     End If
 
@@ -705,7 +761,7 @@ Partial Public Class CLS_D11_Uri
                                                               , FKDef.genmLogKbn.Update _
                                                               , PI_MntYmd _
                                                               , PO_ErrMsg)
-                    If lngSubRtn <> FKDef.cFRW_ERR_SYORI_OK Then
+                    If lngSubRtn <> Com01Def.C_OK Then
                         Return lngRtn
                     End If
 
@@ -717,7 +773,7 @@ Partial Public Class CLS_D11_Uri
             ' whole batch.
             m_Com01.Commit()
             blnTrn = False
-            lngRtn = FKDef.cFRW_ERR_SYORI_OK
+            lngRtn = Com01Def.C_OK
 
         Catch ex As Exception
             ' Frame 0 is this method, so the message ends with this class and method name.
@@ -808,7 +864,7 @@ Partial Public Class CLS_D11_Uri
                 PO_ErrMsg = "他で処理中のため、更新処理ができませんでした。" & vbCrLf _
                           & "(受注データヘッダ　データNo[" & PI_JDataNo & "])"
                 Return intRtn
-            ElseIf (lngRtn <> FKDef.cFRW_ERR_SYORI_OK) Then
+            ElseIf (lngRtn <> Com01Def.C_OK) Then
                 PO_ErrMsg = "受注データボディの更新に失敗しました。" & vbCrLf _
                           & "(受注データヘッダ　データNo[" & PI_JDataNo & "])"
                 Return intRtn
@@ -818,7 +874,7 @@ Partial Public Class CLS_D11_Uri
                 Return intRtn
             End If
 
-            intRtn = FKDef.cFRW_ERR_SYORI_OK
+            intRtn = Com01Def.C_OK
 
         Catch ex As Exception
             Dim st As StackFrame = (New StackTrace).GetFrame(0)

@@ -37,6 +37,24 @@ Partial Public Class CLS_D11_Uri
 
     Partial Public Structure gtypUriHd
 
+        Public NOUKI_YMD As String                          '希望納期(X08)
+        Public TIKU_CD As String                            '地区ｺｰﾄﾞ(X10)
+        Public UNSOU_CD As String                           '運送業者ｺｰﾄﾞ(X10)
+        Public SOUFU_CD As String                           '送付先ｺｰﾄﾞ(X10)
+        Public KOSUU As Integer                             '個数(9)
+        Public MAISUU As Integer                            '枚数(9)
+        Public PROJ_CD As String                            'プロジェクトNo(X14)
+        Public NOUNYU_CD As String                          '納入先コード(X14)
+        Public NOUNYU_NM1 As String                         '納入先名１(X32)
+        Public NOUNYU_NM2 As String                         '納入先名２(X32)
+        Public TEKI_NM1 As String                           '摘要内容１(X32)
+        Public TEKI_NM2 As String                           '摘要内容２(X32)
+        Public OKURI_FL As Integer                          '送状発行済フラグ(Z01)
+        Public RABEL_FL As Integer                          'ラベル発行済フラグ(Z01)
+        Public KNG_HSU_FL As FKDef.genmKngHsuFl             '金額端数区分(X01)
+        Public TAX_HSU_FL As FKDef.genmTaxHsuFl             '税額端数区分(X01)
+        Public CNTER_Tok As Integer                         'コンタクトデータ内部連番(9)(得意先)
+        Public TIKU_NM As String                            '地区名
         Public Sub Initialize()
             KAISYA_CD = ""
             DATA_NO = 0
@@ -205,6 +223,9 @@ Partial Public Class CLS_D11_Uri
         Public Trk_Ymd_To As String
         Public Inpman As String    '入力者
         Public OrderBy As String
+        Dim TokskCd As String
+        Dim SimeYmd_Fr As String
+        Dim SimeYmd_To As String
         Public Sub Initialize()
             DataNo_Fr = 0
             DataNo_To = 0

@@ -117,8 +117,8 @@ Partial Public Class CLS_D11_Uri
                                 End If
                         End Select
 
-                    Case enmKouSiji.Mod
-                    Case enmKouSiji.Delete
+                    Case enmKouSiji.Upd
+                    Case enmKouSiji.Del
                 End Select
             Next
 
@@ -641,8 +641,8 @@ Partial Public Class CLS_D11_Uri
                                 End If
                         End Select
 
-                    Case enmKouSiji.Mod
-                    Case enmKouSiji.Delete
+                    Case enmKouSiji.Upd
+                    Case enmKouSiji.Del
                 End Select
                 PI_HdStruct.Bd(i) = wkUriBd2
             Next

@@ -327,7 +327,7 @@ Partial Public Class CLS_D11_Uri
                 blnTransStart = False
             End If
 
-            DeleteOneDenpyo = ct_Ns_SUCCESS
+            DeleteOneDenpyo = Com01Def.C_OK
 
             ' Exit Try jumps past End Try without entering the Catch. Finally still runs and sees
             ' blnTransStart False.
@@ -416,7 +416,7 @@ Err1:
                 GoTo Err1
             End If
 
-            DeleteOneDenpyo_Kessan = ct_Ns_SUCCESS
+            DeleteOneDenpyo_Kessan = Com01Def.C_OK
 
             '' 最後まで来れば正常終了
             Exit Try
@@ -581,7 +581,7 @@ Err1:
                 blnTransStart = False
             End If
 
-            DeleteOneDenpyo_IkkatuZei = ct_Ns_SUCCESS
+            DeleteOneDenpyo_IkkatuZei = Com01Def.C_OK
 
             Exit Try
 
@@ -773,7 +773,7 @@ Err1:
                 blnTransStart = False
             End If
 
-            DeleteOneDenpyo_Kensyu = ct_Ns_SUCCESS
+            DeleteOneDenpyo_Kensyu = Com01Def.C_OK
 
             Exit Try
 
@@ -957,7 +957,7 @@ Err1:
                 blnTransStart = False
             End If
 
-            DeleteOneDenpyo_SeibiUri = ct_Ns_SUCCESS
+            DeleteOneDenpyo_SeibiUri = Com01Def.C_OK
 
             Exit Try
 

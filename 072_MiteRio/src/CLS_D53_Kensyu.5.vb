@@ -7,6 +7,19 @@ Imports MiteRio.CLS_D53_Kensyu
 Partial Public Class CLS_D53_Kensyu
 
     ''' <summary>
+    ''' 継続時初期表示フラグ (D11_URI_HD.KEIZOKU_INIT_FL) of the sales slips an inspection makes:
+    ''' 0, as FRM_D53 writes it (the automatic continuation of FK23Uri writes 1).
+    ''' </summary>
+    Private Enum enmKeizokuInitFl As Integer
+        [Default] = 0
+    End Enum
+
+    ''' <summary>リース止赤フラグ (D54_KENSYU_BD.LEASE_END_AKA_FL): 0 = not a red (reversing) line.</summary>
+    Private Enum enmLeaseEndAkaFl As Integer
+        NotAka = 0
+    End Enum
+
+    ''' <summary>
     ''' Rewrites one inspection record. It deletes the record's rows and everything derived from
     ''' them, then inserts the given header, lines, returns, sales and stock movements. With
     ''' PI_CanCommit False the caller owns the transaction, and nothing is begun, committed or
@@ -78,7 +91,7 @@ Partial Public Class CLS_D53_Kensyu
 
             ' Returns, sales, shipment locations and the customer flag are touched only when the
             ' instruction is Honsyo.
-            If PO_HdStruct.AraiSiji = enmAraiSiji.Honsyo Then
+            If PO_HdStruct.AraiSiji = enmAraiSiji.Normal Then
 
                 'D13_HENKYAKの削除
                 With m_clsHenk.m_Joken
@@ -132,7 +145,7 @@ Partial Public Class CLS_D53_Kensyu
             End If
 
             '売上データの削除
-            If PO_HdStruct.AraiSiji = enmAraiSiji.Honsyo Then
+            If PO_HdStruct.AraiSiji = enmAraiSiji.Normal Then
 
                 'D11用WHEREクリア
                 With m_clsUri.m_Joken
@@ -218,7 +231,7 @@ Partial Public Class CLS_D53_Kensyu
             Next
 
             '売上、返却、返品
-            If PO_HdStruct.AraiSiji = enmAraiSiji.Honsyo Then
+            If PO_HdStruct.AraiSiji = enmAraiSiji.Normal Then
 
                 If PO_LstHenk.Count > 0 Then
                     'D13_HENKYAK登録
@@ -444,7 +457,7 @@ Partial Public Class CLS_D53_Kensyu
 
             End If
             '売上場所へ戻す
-            If PO_HdStruct.AraiSiji = enmAraiSiji.Honsyo Then
+            If PO_HdStruct.AraiSiji = enmAraiSiji.Normal Then
                 If strTmpWhere.Trim <> "" Then
                     ' The shipments of both the removed returns and the new returns are in this
                     ' list, and each appears only once.
@@ -461,7 +474,7 @@ Partial Public Class CLS_D53_Kensyu
                 GoTo PROC_EXIT
             End If
 
-            If PO_HdStruct.AraiSiji = enmAraiSiji.Honsyo Then
+            If PO_HdStruct.AraiSiji = enmAraiSiji.Normal Then
                 '休止フラグの更新
 
                 '取引先マスタに更新ロックをかける

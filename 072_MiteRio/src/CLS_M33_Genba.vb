@@ -1152,7 +1152,7 @@ Public Class CLS_M33_Genba
 
             '他事業所の参照・更新権限チェック
             '自事業所でない場合は自事業所のみ更新可能
-            If FK01.gstrInpYaku = FKDef.genmYaku.OtherJigyoOK OrElse FK01.gstrInpJigyou.Trim = CStr(dsSelect.Tables(0).Rows(0).Item("JIGYOU_CD")).Trim Then
+            If CInt(FK01.gstrInpYaku) = FKDef.genmYaku.OtherJigyoOK OrElse FK01.gstrInpJigyou.Trim = CStr(dsSelect.Tables(0).Rows(0).Item("JIGYOU_CD")).Trim Then
                 '自事業所・・・参照・更新可能
             Else
                 ' Reached when the user's role is not OtherJigyoOK and their office code, trimmed,
@@ -1579,7 +1579,7 @@ Public Class CLS_M33_Genba
             SQL.AppendLine(" SYUKKA.GENBA_CD = '" & FncSqlEsc(PI_GenbaCd) & "' AND ")
             ' Shipments whose item kind has no M62_HIN_SYU row drop out here, because a comparison
             ' against the joined NULL is never true.
-            SQL.AppendLine(" HIN_SYU.HIN_SYU_BNR >= " & FKDef.genmHinSyuBnr.hinKubun_BikoHoumon & " AND ")       '返却残対象以上の品種
+            SQL.AppendLine(" HIN_SYU.HIN_SYU_BNR >= " & FKDef.genmHinSyuBnr.Rent_Ikkatu & " AND ")       '返却残対象以上の品種
             ' HEN_SUMI_FL 1 marks a finished return; any other value counts as outstanding.
             SQL.AppendLine(" SYUKKA.HEN_SUMI_FL <> 1 AND ")
             SQL.AppendLine(" SYUKKA.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")

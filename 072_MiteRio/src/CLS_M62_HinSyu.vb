@@ -277,9 +277,9 @@ Public Class CLS_M62_HinSyu
         ' Siha categories are always left out. Uti categories are left out only when
         ' PI_GetSystemUse is False.
         If PI_GetSystemUse = False Then '内部利用の商品種別は取得しない
-            strSQL = strSQL & " HIN_SYU_BNR <> " & FKDef.genmHinSyuBnr.Uti & " AND "
+            strSQL = strSQL & " HIN_SYU_BNR <> " & FKDef.genmHinSyuBnr.SystemUse & " AND "
         End If
-        strSQL = strSQL & " HIN_SYU_BNR <> " & FKDef.genmHinSyuBnr.Siha & " AND "
+        strSQL = strSQL & " HIN_SYU_BNR <> " & FKDef.genmHinSyuBnr.SystemUse_Jokyaku & " AND "
         If PI_Cd <> "" Then
             strSQL = strSQL & " HNS.HIN_SYU_CD = '" & FncSqlStr(PI_Cd) & "' AND "
         End If

@@ -173,7 +173,7 @@ Public Module FK03Ken
             GENBA_NM2 = ""
             SOUKO_CD = ""
             SOUKO_RM = ""
-            LOG_FL = FKDef.genmLogKbn.確定済み
+            LOG_FL = FKDef.genmLogKbn.Current
             TAN_RM = ""
 
         End Sub

@@ -24,7 +24,7 @@ Partial Public Module FK23Uri
 
         ' The result starts at C_FATAL, so every early exit and every caught exception reports
         ' failure unless C_OK is set explicitly.
-        GetSeiqZumiData = C_FATAL
+        GetSeiqZumiData = FUNCTION_UNDEF_ERR_CODE
         Dim strSQL As New StringBuilder
         Dim cnError As Com01Def.Com01Err
         Dim DsTran As DataSet = Nothing
@@ -169,7 +169,7 @@ Partial Public Module FK23Uri
                                     ByRef PO_SaiWrnMsg As String) As Integer
         ' Stays C_FATAL on every path that does not set another value, including a nonzero result
         ' from UpdHdLst_Syukka such as its cancel code 100.
-        AutoKeizokuProc = C_FATAL
+        AutoKeizokuProc = FUNCTION_UNDEF_ERR_CODE
         Dim cnError As Integer
 
         Dim bTransStarted As Boolean = False
@@ -284,7 +284,7 @@ Partial Public Module FK23Uri
                                 cnError = m_clsUri.Lock_D06_JYU_HD(gstrKaiCd, m_JyuCnterLst(hdIdx).JDATA_NO, PO_ErrMsg, m_JyuCnterLst(hdIdx).CNTER)
                                 ' Timeout and error codes are passed through to the caller. Any
                                 ' other failure returns C_FATAL.
-                                If cnError = C_ERR_TIMEOUT OrElse cnError = C_ERROR Then
+                                If cnError = Com01Def.Com01Err.LockErr OrElse cnError = C_ERR Then
                                     AutoKeizokuProc = cnError
                                     Exit Try
                                 ElseIf cnError <> C_OK Then
@@ -316,7 +316,7 @@ Partial Public Module FK23Uri
                                     ' before the transaction began.
                                     cnError = m_clsUri.DeleteOneDenpyo(purHd, strSvrTime, False, PO_ErrMsg, _
                                                                        False, False)
-                                    If cnError = C_ERR_TIMEOUT OrElse cnError = C_ERROR Then
+                                    If cnError = Com01Def.Com01Err.LockErr OrElse cnError = C_ERR Then
                                         AutoKeizokuProc = cnError
                                         Exit Try
                                     ElseIf cnError <> C_OK Then
@@ -342,7 +342,7 @@ Partial Public Module FK23Uri
                                     purHd = m_UpdHdLst(rtnCnt)
                                     cnError = m_clsUri.InsertOneDenpyo(purHd, strSvrTime, False, PO_ErrMsg, PO_SaiWrnMsg, _
                                                                        False, False, 0D)
-                                    If cnError = C_ERR_TIMEOUT OrElse cnError = C_ERROR Then
+                                    If cnError = Com01Def.Com01Err.LockErr OrElse cnError = C_ERR Then
                                         AutoKeizokuProc = cnError
                                         Exit Try
                                     ElseIf cnError <> C_OK Then
@@ -417,7 +417,7 @@ LblExitFunc:
     '******************************************************************************
     Public Function Lock_M32_TOKSK_Kessan(ByRef PO_ErrMsg As String) As Integer
 
-        Lock_M32_TOKSK_Kessan = C_FATAL
+        Lock_M32_TOKSK_Kessan = FUNCTION_UNDEF_ERR_CODE
         Dim cnError As Com01Def.Com01Err
         Dim strSQL As New StringBuilder
         Dim rsTran As DataSet = Nothing
@@ -489,7 +489,7 @@ LblExit:
                                      ByRef PO_frmSyori As FRM_COM09_001, _
                                      ByRef PO_ErrMsg As String) As Integer
 
-        UpdHdLst_Syukka = C_FATAL
+        UpdHdLst_Syukka = FUNCTION_UNDEF_ERR_CODE
         Dim cnError As Integer
 
         Dim purSyukkaData As New gtypSyukkaData
@@ -514,8 +514,8 @@ LblExit:
                                            , purSyukkaData.JyuHd.CNTER _
                                            , PO_ErrMsg)
                 If cnError <> C_OK Then
-                    If cnError = C_ERROR Then
-                        UpdHdLst_Syukka = C_ERROR
+                    If cnError = C_ERR Then
+                        UpdHdLst_Syukka = C_ERR
                     End If
                     Exit Try
                 End If
@@ -609,7 +609,7 @@ LblExit:
                                      ByVal PI_Cnter As Integer, _
                                      ByRef PO_ErrMsg As String) As Integer
 
-        AddToJyuCnterLst = C_FATAL
+        AddToJyuCnterLst = FUNCTION_UNDEF_ERR_CODE
 
         Dim purJyuCnter As New typJyuCnter
 
@@ -623,7 +623,7 @@ LblExit:
                     If m_JyuCnterLst(cntCnter).CNTER = PI_Cnter Then
                         AddToJyuCnterLst = C_OK
                     Else
-                        AddToJyuCnterLst = C_ERROR
+                        AddToJyuCnterLst = C_ERR
                         PO_ErrMsg = "対象の受注データに対して他端末もしくは自端末から更新処理が行われています。" _
                                     & vbCrLf & "(受注データヘッダ　データNo[" & CStr(PI_JDataNo) & "])"
                     End If

@@ -175,7 +175,7 @@ OverFlowChk:
 
         ' This returns RTN_OK even after overflow or an exception. Failure shows only through a
         ' non-empty PO_ErrMsg.
-        Return RTN_OK
+        Return Com01Def.C_OK
 
     End Function
 
@@ -319,7 +319,7 @@ OverFlowChk:
             Else
                 ' RTN_OK is set only here. An amount of 0 from an unhandled code still counts as
                 ' success.
-                BaseRtnCode = RTN_OK
+                BaseRtnCode = Com01Def.C_OK
             End If
 
 
@@ -404,7 +404,7 @@ OverFlowChk:
                 wOverFlow = True
             Else
                 ' A zero base fee passes the check and returns RTN_OK.
-                BaseRtnCode = RTN_OK
+                BaseRtnCode = Com01Def.C_OK
             End If
 
 
@@ -470,8 +470,8 @@ OverFlowChk:
 
             Select Case PI_TaxProcFl
                 ' Only these four processing kinds split PI_Kin into a pre-tax amount and tax.
-                Case FKDef.genmTaxProcFl.ProcKomi, FKDef.genmTaxProcFl.ProcKomiNuki, _
-                     FKDef.genmTaxProcFl.ProcKomiJun, FKDef.genmTaxProcFl.ProcKomiNukiJun
+                Case FKDef.genmTaxProcFl.SeiqSoto, FKDef.genmTaxProcFl.DenSoto, _
+                     FKDef.genmTaxProcFl.DenMeisaiSoto, FKDef.genmTaxProcFl.GyoSoto
 
                     Com07.COM07_CalcZeiOff(PI_Kin, PI_Zeirit, Com07.Com07_Zeikbn.Soto, PI_TaxHsuFl, wZeiOff, wLineZei)
 
@@ -487,7 +487,7 @@ OverFlowChk:
                -99999999999D > wZeiOff OrElse wZeiOff > 99999999999D Then
                 wOverFlow = True
             Else
-                BaseRtnCode = RTN_OK
+                BaseRtnCode = Com01Def.C_OK
             End If
 
         Catch ex As OverflowException
@@ -617,7 +617,7 @@ OverFlowChk:
             PO_SubLine.GEN_ZEI = CDec(wRow("GEN_ZEI"))
             PO_SubLine.CNTER = CInt(wRow("CNTER"))
 
-            wReturn = RTN_OK
+            wReturn = Com01Def.C_OK
 
         Catch ex As Exception
             With New System.Diagnostics.StackTrace().GetFrame(0)

@@ -8,6 +8,8 @@ Imports VB = Microsoft.VisualBasic
 ''' </summary>
 ''' <remarks></remarks>
 Partial Public Module FK23Uri
+    '処理中断(読み込んだデータは返す)
+    Private Const RTN_OK_BUT_CANCEL As Integer = 1
 
     '伝票税抜き品名
     Private Const C_DENPYOUZEI_HINMEI As String = "消費税"
@@ -31,6 +33,10 @@ Partial Public Module FK23Uri
     Private Const C_NOTICE_CHECK_JYU_WARIKOMI As String = "受注データの割り込み更新チェック"
     Private Const C_NOTICE_CHECK_TOKSK_KESSAN As String = "得意先決算データのチェック"
     Private Const C_NOTICE_INSERT_URIDATA As String = "売上データの登録"
+    ' Step numbers of the progress form (FRM_COM09_001.ShowProgress) while the shipment data is
+    ' read: 0 = C_NOTICE_CALC_PRESIMEYMD (the WF34 work table), 1 = C_NOTICE_READ_SYUKKADATA.
+    Private Const PRG_LVL_FM As Integer = 0
+    Private Const PRG_LVL_IN As Integer = 1
 
     Private m_clsUri As CLS_D11_Uri
     Private m_clsHenk As CLS_D13_Henk
@@ -68,7 +74,7 @@ Partial Public Module FK23Uri
 
         Const THIS_METHOD_NAME As String = "Initialize"
 
-        Dim iRtn As Integer = RTN_ERR
+        Dim iRtn As Integer = Com01Def.C_ERR
         Dim iRet As Integer
 
         Try
@@ -96,10 +102,10 @@ Partial Public Module FK23Uri
 
             '課税区分情報のセット
             iRet = MDL_FK14.FK14_SetKazeiInfo(m_Kazei, PO_ErrMsg)
-            If iRet <> RTN_OK Then
-                ' Only RTN_NOTEXIST gets a message here. Other failures keep whatever message
+            If iRet <> Com01Def.C_OK Then
+                ' Only Com01Def.C_ERR_NODATA gets a message here. Other failures keep whatever message
                 ' FK14_SetKazeiInfo set.
-                If iRet = RTN_NOTEXIST Then
+                If iRet = Com01Def.C_ERR_NODATA Then
                     PO_ErrMsg = "システムエラーです。" & vbCrLf & "（課税区分マスタのデータが空です。）"
                 End If
                 GoTo PROC_EXIT
@@ -107,10 +113,10 @@ Partial Public Module FK23Uri
 
             '伝区情報("5:売上"の伝区情報が全てセットされている)
             iRet = FK07.FK07_SetDenkuLst("5", m_DenkuUriAll, Nothing, PO_ErrMsg, 1, "", False)
-            If iRet <> RTN_OK Then
-                ' Only RTN_NOTEXIST gets a message here. Other failures keep whatever message
+            If iRet <> Com01Def.C_OK Then
+                ' Only Com01Def.C_ERR_NODATA gets a message here. Other failures keep whatever message
                 ' FK07_SetDenkuLst set.
-                If iRet = RTN_NOTEXIST Then
+                If iRet = Com01Def.C_ERR_NODATA Then
                     PO_ErrMsg = "システムエラーです。" & vbCrLf & "（伝区マスタのデータが不足しています。）"
                 End If
                 GoTo PROC_EXIT
@@ -122,14 +128,14 @@ Partial Public Module FK23Uri
             ' succeeds, and m_sHinSyuCd_Zei keeps its previous value, which is empty on first
             ' use. Only a negative result fails, and because this call takes no message
             ' argument it does not set PO_ErrMsg.
-            If iRet = RTN_OK Then
+            If iRet = Com01Def.C_OK Then
                 m_sHinSyuCd_Zei = FK02.gusrFK02_Hin.HIN_SYU_CD
-            ElseIf iRet < RTN_OK Then
+            ElseIf iRet < Com01Def.C_OK Then
                 '取得失敗
                 GoTo PROC_EXIT
             End If
 
-            iRtn = RTN_OK
+            iRtn = Com01Def.C_OK
 
 
 PROC_EXIT:
@@ -166,7 +172,7 @@ PROC_EXIT:
 
         Const THIS_METHOD_NAME As String = "ReadSyukkaHenkData"
 
-        Dim iRtn As Integer = RTN_ERR
+        Dim iRtn As Integer = Com01Def.C_ERR
         Dim iRet As Integer
 
         Dim ds As DataSet = Nothing
@@ -193,7 +199,7 @@ PROC_EXIT:
 
             'WF34_TOKSKの全件削除
             iRet = TruncateTable_WF34_TOKSK(PO_ErrMsg)
-            If iRet <> RTN_OK Then
+            If iRet <> Com01Def.C_OK Then
                 GoTo PROC_EXIT
             End If
 
@@ -203,12 +209,12 @@ PROC_EXIT:
 
             'WF34_TOKSKへの追加
             iRet = Insert_WF34_TOKSK(PI_KeizokuJoken, PO_ErrMsg)
-            ' RTN_NOTEXIST from the insert, meaning no customer matched, is passed through.
-            ' Every other failure returns RTN_ERR.
-            If iRet <> RTN_OK Then
-                If iRet = RTN_NOTEXIST Then
+            ' Com01Def.C_ERR_NODATA from the insert, meaning no customer matched, is passed through.
+            ' Every other failure returns Com01Def.C_ERR.
+            If iRet <> Com01Def.C_OK Then
+                If iRet = Com01Def.C_ERR_NODATA Then
                     '読込対象なし
-                    iRtn = RTN_NOTEXIST
+                    iRtn = Com01Def.C_ERR_NODATA
                 End If
                 GoTo PROC_EXIT
             End If
@@ -217,7 +223,7 @@ PROC_EXIT:
 
             'WF34_TOKSKの更新(採用する前回締日の算出)
             iRet = Update_WF34_TOKSK(PI_KeizokuJoken.SIME_YMD, PO_ErrMsg)
-            If iRet <> RTN_OK Then
+            If iRet <> Com01Def.C_OK Then
                 GoTo PROC_EXIT
             End If
 
@@ -243,9 +249,9 @@ PROC_EXIT:
 
                 'データを抽出
                 iRet = SetToStruct_SyukkaData(ds.Tables(0).Rows(i), PI_KeizokuJoken.SIME_YMD, stcRec, PO_ErrMsg)
-                ' One failing row stops the read with RTN_ERR, and the rows already added stay
+                ' One failing row stops the read with Com01Def.C_ERR, and the rows already added stay
                 ' in PO_DataLst.
-                If iRet <> RTN_OK Then
+                If iRet <> Com01Def.C_OK Then
                     GoTo PROC_EXIT
                 End If
                 PO_DataLst.Add(stcRec)
@@ -259,7 +265,7 @@ PROC_EXIT:
                 '中断の場合
                 If frmPrg.CancelClicked = True Then
                     ' On cancel, PO_DataLst keeps the rows read so far, and the caller gets
-                    ' RTN_OK_BUT_CANCEL instead of RTN_ERR.
+                    ' RTN_OK_BUT_CANCEL instead of Com01Def.C_ERR.
                     iRtn = RTN_OK_BUT_CANCEL
                     GoTo PROC_EXIT
                 End If
@@ -268,11 +274,11 @@ PROC_EXIT:
 
             'データ０件
             If PO_DataLst.Count = 0 Then
-                iRtn = RTN_NOTEXIST
+                iRtn = Com01Def.C_ERR_NODATA
                 GoTo PROC_EXIT
             End If
 
-            iRtn = RTN_OK
+            iRtn = Com01Def.C_OK
 
 ' PROC_EXIT sits inside the Try, so every GoTo still runs the Finally, which disposes the dataset
 ' and closes the progress form.
@@ -349,7 +355,7 @@ PROC_EXIT:
 
         Const THIS_METHOD_NAME As String = "TruncateTable_WF34_TOKSK"
 
-        Dim iRtn As Integer = RTN_ERR
+        Dim iRtn As Integer = Com01Def.C_ERR
         Dim sbSqlStr As New System.Text.StringBuilder
 
         Try
@@ -374,7 +380,7 @@ PROC_EXIT:
                     Exit Try
             End Select
 
-            iRtn = RTN_OK
+            iRtn = Com01Def.C_OK
 
 
 PROC_EXIT:
@@ -406,7 +412,7 @@ PROC_EXIT:
 
         Const THIS_METHOD_NAME As String = "Insert_WF34_TOKSK"
 
-        Dim iRtn As Integer = RTN_ERR
+        Dim iRtn As Integer = Com01Def.C_ERR
         Dim sbSqlStr As New System.Text.StringBuilder
         Dim intRetCnt As Integer
 
@@ -481,16 +487,16 @@ PROC_EXIT:
                                 ""
                     Exit Try
             End Select
-            ' Zero inserted rows means no customer matched. Returning RTN_NOTEXIST lets the
+            ' Zero inserted rows means no customer matched. Returning Com01Def.C_ERR_NODATA lets the
             ' caller report that there is no data instead of an error.
             If intRetCnt = 0 Then
                 '追加対象なし
-                iRtn = RTN_NOTEXIST
+                iRtn = Com01Def.C_ERR_NODATA
                 GoTo PROC_EXIT
             End If
 
             'エラー無し
-            iRtn = RTN_OK
+            iRtn = Com01Def.C_OK
 
 
 PROC_EXIT:
@@ -532,11 +538,11 @@ PROC_EXIT:
 
         Const THIS_METHOD_NAME As String = "Update_WF34_TOKSK"
 
-        Dim iRtn As Integer = RTN_ERR
+        Dim iRtn As Integer = Com01Def.C_ERR
         Dim sbSqlStr As New System.Text.StringBuilder
 
         ' Com06_99toDD, Com06_DDto99 and the Date below run before the Try, so a PI_KonSimeYmd
-        ' that is too short or not numeric throws to the caller instead of returning RTN_ERR
+        ' that is too short or not numeric throws to the caller instead of returning Com01Def.C_ERR
         ' with a message. Only the year and month of the first result are used, and the day is
         ' forced to 1.
         Dim sKonSimeDD99 As String = Com06_99toDD(PI_KonSimeYmd)
@@ -710,7 +716,7 @@ PROC_EXIT:
             End Select
 
             'エラー無し
-            iRtn = RTN_OK
+            iRtn = Com01Def.C_OK
 
 
 PROC_EXIT:

@@ -218,7 +218,7 @@ Partial Public Class FRM_D57_001
             intRtn = FK01_GetSaiban(False, "G", m_KjnDate.DefaultDenYmd, m_Saiban.SAIBANHOU, m_Saiban.DATA_NO, m_Saiban.DEN_NO, strErrMsg, m_Saiban.MIN_NO, m_Saiban.MAX_NO)
             ' Exit Sub inside Try still runs Finally, so any message the numbering call put in
             ' strErrMsg is shown and focus is still set.
-            If intRtn <> RTN_OK Then
+            If intRtn <> Com01Def.C_OK Then
                 Exit Sub
             End If
 
@@ -400,7 +400,7 @@ Partial Public Class FRM_D57_001
             '伝票指定チェック
             '----------------------------------------------------------------------------------------------------------------------------------------
             intRtn = ErrCheck_Add_1(objFocusCtrl, strErrMsg)
-            If intRtn <> RTN_OK Then
+            If intRtn <> Com01Def.C_OK Then
                 Exit Sub
             End If
 
@@ -481,7 +481,7 @@ Partial Public Class FRM_D57_001
             'スプレッドセット
             '----------------------------------------------------------------------------------------------------------------------------------------
             intRtn = SetSpdFromList_New(m_KensyuOld.Bd, strErrMsg)
-            If intRtn <> RTN_OK Then
+            If intRtn <> Com01Def.C_OK Then
                 Exit Sub
             End If
 
@@ -551,7 +551,7 @@ Partial Public Class FRM_D57_001
             End If
 
             intRtn = ErrCheck_Edit_1(objFocusCtrl, strErrMsg, False)
-            If intRtn <> RTN_OK Then
+            If intRtn <> Com01Def.C_OK Then
                 Exit Sub
             End If
 
@@ -601,7 +601,7 @@ Partial Public Class FRM_D57_001
                 'スプレッドセット
                 '----------------------------------------------------------------------------------------------------------------------------------------
                 intRtn = SetSpdFromList_UpdDel(m_SeibiUriOld.Bd, strErrMsg)
-                If intRtn <> RTN_OK Then
+                If intRtn <> Com01Def.C_OK Then
                     Exit Sub
                 End If
 
@@ -686,7 +686,7 @@ Partial Public Class FRM_D57_001
             End Select
 
             intRtn = ErrCheck_Edit_1(objFocusCtrl, strErrMsg, True)
-            If intRtn <> RTN_OK Then
+            If intRtn <> Com01Def.C_OK Then
                 Exit Sub
             End If
 
@@ -733,7 +733,7 @@ Partial Public Class FRM_D57_001
                 'スプレッドセット
                 '----------------------------------------------------------------------------------------------------------------------------------------
                 intRtn = SetSpdFromList_UpdDel(m_SeibiUriOld.Bd, strErrMsg)
-                If intRtn <> RTN_OK Then
+                If intRtn <> Com01Def.C_OK Then
                     Exit Sub
                 End If
 

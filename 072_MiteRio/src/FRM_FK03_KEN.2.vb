@@ -143,7 +143,7 @@ Partial Public Class FRM_FK03_KEN
 
             ' With no log data, both the log panel and grid column 0 are hidden and disabled
             ' together.
-            If m_InitialCond.Default_LogData = eneLogDataOfDenpyoKensaku._Nashi Then
+            If m_InitialCond.Default_LogData = genmFK03KenInitialCond_LogData.OutOfUse Then
                 lblLogData_Title.Visible = False
 
                 With pnlLogData

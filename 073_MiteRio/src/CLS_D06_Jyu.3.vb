@@ -291,7 +291,7 @@ Partial Public Class CLS_D06_Jyu
             End If
 
             If PI_CanCommit Then
-                If CType(m_Com01.BeginTrans(), FKDef.enmResult) <> FKDef.enmResult.OK Then
+                If CType(m_Com01.BeginTrans(), Com01Def.Com01Err) <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
@@ -309,7 +309,7 @@ Partial Public Class CLS_D06_Jyu
                 Select Case KouSiji
                     Case enmKouSiji.Add
                         CmnRet = InsertOneDenpyo(PI_HdList(intsi), PI_MntYmd, False, PO_ErrMsg, PO_SaiWrnMsg, False)
-                        If CmnRet <> CInt(FKDef.enmResult.OK) Then
+                        If CmnRet <> CInt(Com01Def.Com01Err.Ok) Then
                             Exit Try
                         End If
                     Case enmKouSiji.Upd
@@ -320,7 +320,7 @@ Partial Public Class CLS_D06_Jyu
                         CmnRet = -100 Then
                             intRetCD = CmnRet
                             Exit Try
-                        ElseIf CmnRet <> CInt(FKDef.enmResult.OK) Then
+                        ElseIf CmnRet <> CInt(Com01Def.Com01Err.Ok) Then
                             Exit Try
                         End If
                     Case enmKouSiji.Del
@@ -329,7 +329,7 @@ Partial Public Class CLS_D06_Jyu
                         CmnRet = -100 Then
                             intRetCD = CmnRet
                             Exit Try
-                        ElseIf CmnRet <> CInt(FKDef.enmResult.OK) Then
+                        ElseIf CmnRet <> CInt(Com01Def.Com01Err.Ok) Then
                             Exit Try
                         End If
                 End Select
@@ -341,7 +341,7 @@ Partial Public Class CLS_D06_Jyu
                 ' work that is already committed.
                 blnTransFlg = False
             End If
-            intRetCD = CInt(FKDef.enmResult.OK)
+            intRetCD = CInt(Com01Def.Com01Err.Ok)
 
         Catch ex As Exception
             Dim objTrace As New System.Diagnostics.StackTrace

@@ -329,7 +329,7 @@ Partial Public Class CLS_D06_Jyu
 
     End Function
 
-    ' Merged from 072_MiteRio/src/CLS_D06_Jyu.5.vb, 072_MiteRio/src/CLS_D06_Jyu.6.vb, 072_MiteRio/src/CLS_D06_Jyu.7.vb: members that callers use and this copy lacks.
+    ' Merged from 072_MiteRio/src/CLS_D06_Jyu.5.vb, 072_MiteRio/src/CLS_D06_Jyu.6.vb, 072_MiteRio/src/CLS_D06_Jyu.7.vb, 072_MiteRio/src/CLS_D06_Jyu.8.vb: members that callers use and this copy lacks.
     Public Function Update_D06_JYU_HD_Cnter(PI_KaisyaCd As String, PI_JDataNo As Integer _
                                         , ByRef PO_ErrMsg As String) As Integer
 
@@ -457,7 +457,7 @@ Partial Public Class CLS_D06_Jyu
         Dim objCom As Com01Def.Com01Err     'Com01Err定義値
         Dim iRetUpdate As Integer           '更新結果
 
-        Update_D07_JYU_BD_AllMinou = FK01.FUNCTION_ERR
+        Update_D07_JYU_BD_AllMinou = Com01Def.FUNCTION_UNDEF_ERR_CODE
         Dim SQL As New StringBuilder
 
         Try
@@ -499,7 +499,7 @@ Partial Public Class CLS_D06_Jyu
             End Select
 
 
-            Update_D07_JYU_BD_AllMinou = FK01.FUNCTION_OK
+            Update_D07_JYU_BD_AllMinou = Com01Def.FUNCTION_NORMAL_CODE
 
         Catch ex As Exception
             Dim currentMethod As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
@@ -507,7 +507,6 @@ Partial Public Class CLS_D06_Jyu
         End Try
 
     End Function
-    ' Merged from 072_MiteRio/src/CLS_D06_Jyu.8.vb: members that callers use and this copy lacks.
     Public Structure gtypJyuBd2
         ''' <summary>
         ''' This is the only flag in this structure; Initialize sets it to False.
@@ -560,4 +559,11 @@ Partial Public Class CLS_D06_Jyu
 
         End Sub
     End Structure
+    Private Shared Function QuoteSqlText(value As Object) As String
+        If value Is Nothing Then Return ""
+        ' Doubling each single quote keeps the value inside the surrounding '...' literal: it's
+        ' becomes it''s. Nothing becomes an empty string, so it is stored as ''. Numeric values
+        ' are appended without this call and without quotes.
+        Return CStr(value).Replace("'", "''")
+    End Function
 End Class

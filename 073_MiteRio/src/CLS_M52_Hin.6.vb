@@ -24,7 +24,7 @@ Partial Public Class CLS_M52_Hin
         Dim HinRow As DataRow
         Dim wkSoukoHin As New gtypSoukoHin
         Dim iRtn As Com01Err = Nothing
-        GetSoukoHin = gCom01_NG
+        GetSoukoHin = Com01Err.Err
 
         Try
             PO_ErrMsg = ""
@@ -55,7 +55,7 @@ Partial Public Class CLS_M52_Hin
             End If
             ' Inv returns gCom01_INV, not NG or OK, with the list left empty.
             If iRtn = Com01Err.Inv Then
-                GetSoukoHin = gCom01_INV
+                GetSoukoHin = Com01Err.Inv
                 Ds.Dispose()
                 Ds = Nothing
                 Exit Try
@@ -72,7 +72,7 @@ Partial Public Class CLS_M52_Hin
             Ds = Nothing
 
             'メニュークラスへ戻るためOKでぬける
-            GetSoukoHin = gCom01_OK
+            GetSoukoHin = Com01Err.Ok
         Catch ex As Exception
             Dim omethod As New StackTrace()
             ' Frame 0 of a new StackTrace is the current method, so the message names this class
@@ -106,7 +106,7 @@ Partial Public Class CLS_M52_Hin
         '倉庫商品マスタを読み込む
         Dim strSQL As String = ""
         Dim iRtn As Com01Err = Nothing
-        GetSoukoHin = gCom01_NG
+        GetSoukoHin = Com01Err.Err
 
         Try
             PO_ErrMsg = ""
@@ -127,12 +127,12 @@ Partial Public Class CLS_M52_Hin
                 Exit Try
             End If
             If iRtn = Com01Err.Inv Then
-                GetSoukoHin = gCom01_INV
+                GetSoukoHin = Com01Err.Inv
                 Exit Try
             End If
 
             'メニュークラスへ戻るためOKでぬける
-            GetSoukoHin = gCom01_OK
+            GetSoukoHin = Com01Err.Ok
         Catch ex As Exception
             Dim omethod As New StackTrace()
             Dim st As StackFrame = omethod.GetFrame(0)
@@ -249,7 +249,7 @@ Partial Public Class CLS_M52_Hin
         Dim succRet As Com01Err = Nothing
         Dim strSQL As String = ""
         Dim wkSoukoHin As New gtypSoukoHin
-        FncUpdateSoukoHin = gCom01_NG
+        FncUpdateSoukoHin = Com01Err.Err
 
         Try
             PO_ErrMsg = ""
@@ -273,7 +273,7 @@ Partial Public Class CLS_M52_Hin
             If iRet = -150 Then
                 GoTo AddSoukoHin
             End If
-            If iRet <> gCom01_OK Then
+            If iRet <> Com01Err.Ok Then
                 '他で掴みっぱなしのデータがあれば関数を抜ければCOMMIT or ROLLBACKしてくれるので抜ける
                 GoTo EndSecondTry
             End If
@@ -306,7 +306,7 @@ Partial Public Class CLS_M52_Hin
                 ' ChrW(12288) is the full-width space U+3000 that separates the master name from
                 ' the key list.
                 PO_ErrMsg &= "(倉庫商品マスタ" & ChrW(12288) & "倉庫コード[" & PI_UpdStruct.SOUKO_CD & "]、商品コード[" & PI_UpdStruct.HIN_CD & "]、寸法１[" & PI_UpdStruct.SUNPOU_1 & "]、寸法２[" & PI_UpdStruct.SUNPOU_2 & "]、寸法３[" & PI_UpdStruct.SUNPOU_3 & "]、長さ[" & PI_UpdStruct.SUNPOU_4 & "])"
-                FncUpdateSoukoHin = gCom01_LOCK
+                FncUpdateSoukoHin = Com01Err.LockErr
                 GoTo ErrExit2
             ElseIf succRet <> Com01Err.Ok Then
                 '更新エラー
@@ -345,7 +345,7 @@ AddSoukoHin:
                 ' transaction. Commit or rollback of the new row is left to this method or its
                 ' caller.
                 iRet = Me.FncInsertSoukoHin(wkSoukoHin, False, PO_ErrMsg)
-                If iRet <> gCom01_OK Then
+                If iRet <> Com01Err.Ok Then
                     GoTo ErrExit2
                 End If
                 ' PO_UpdCnt is not touched on this path, and neither count is reset on entry. The
@@ -360,7 +360,7 @@ EndSecondTry:
             ' Commit only when this call owns the transaction. Clearing the flag keeps the Finally
             ' from rolling back.
             If PI_CanCommit = True Then m_Com01.Commit() : bTranStarted = False
-            FncUpdateSoukoHin = gCom01_OK
+            FncUpdateSoukoHin = Com01Err.Ok
 
             GoTo EndExit
 
@@ -373,7 +373,7 @@ EndSecondTry:
             ' Rollback only when this call began the transaction and did not reach OK. Both commit
             ' paths clear bTranStarted, so a committed transaction is never rolled back. GoTo out
             ' of the Try still runs this Finally.
-            If FncUpdateSoukoHin <> gCom01_OK And PI_CanCommit = True And bTranStarted = True Then 'トランザクションをかけた人
+            If FncUpdateSoukoHin <> Com01Err.Ok And PI_CanCommit = True And bTranStarted = True Then 'トランザクションをかけた人
 
                 Call m_Com01.RollBack() : bTranStarted = False
 
@@ -404,7 +404,7 @@ EndExit:
         Dim strSQL As String = ""
         Dim iRet As Com01Err = Nothing
         Dim ds As DataSet = Nothing
-        GetHin_NotSoukoRegist = gCom01_NG
+        GetHin_NotSoukoRegist = Com01Err.Err
 
         Try
             PO_ErrMsg = ""
@@ -445,7 +445,7 @@ EndExit:
                 Exit Try
             End If
             If iRet = Com01Err.Inv Then
-                GetHin_NotSoukoRegist = gCom01_INV
+                GetHin_NotSoukoRegist = Com01Err.Inv
                 ' Inv returns gCom01_INV with both lists left empty.
                 ds.Dispose() : ds = Nothing
                 Exit Try
@@ -464,7 +464,7 @@ EndExit:
 
             'メニュークラスへ戻るためOKでぬける
             ds.Dispose() : ds = Nothing
-            GetHin_NotSoukoRegist = gCom01_OK
+            GetHin_NotSoukoRegist = Com01Err.Ok
         Catch ex As Exception
             Dim omethod As New StackTrace()
             Dim st As StackFrame = omethod.GetFrame(0)
@@ -499,7 +499,7 @@ EndExit:
         Dim bTranStarted As Boolean = False     '他でボタンイベントから渡されたTRANSはでない
         Dim strSQL As String = ""
 
-        FncInsertSoukoHin = gCom01_NG
+        FncInsertSoukoHin = Com01Err.Err
 
         Try
             PO_ErrMsg = ""
@@ -564,12 +564,12 @@ EndExit:
             If succRet = Com01Err.PrKeyErr Then
                 PO_ErrMsg = "他の端末または他の処理で同じ主キーをもつデータが登録されたため登録できませんでした。"
                 PO_ErrMsg &= "(倉庫商品マスタ" & ChrW(12288) & "倉庫コード[" & PI_AddStruct.SOUKO_CD & "]、商品コード[" & PI_AddStruct.HIN_CD & "]、寸法１[" & PI_AddStruct.SUNPOU_1 & "]、寸法２[" & PI_AddStruct.SUNPOU_2 & "]、寸法３[" & PI_AddStruct.SUNPOU_3 & "]、長さ[" & PI_AddStruct.SUNPOU_4 & "])"
-                FncInsertSoukoHin = gCom01_PRKEY
+                FncInsertSoukoHin = Com01Err.PrKeyErr
                 GoTo ErrExit2
             ElseIf succRet = Com01Err.LockErr Then
                 PO_ErrMsg = "他の端末または他の処理で処理中のため、追加処理ができませんでした。"
                 PO_ErrMsg &= "(倉庫商品マスタ" & ChrW(12288) & "倉庫コード[" & PI_AddStruct.SOUKO_CD & "]、商品コード[" & PI_AddStruct.HIN_CD & "]、寸法１[" & PI_AddStruct.SUNPOU_1 & "]、寸法２[" & PI_AddStruct.SUNPOU_2 & "]、寸法３[" & PI_AddStruct.SUNPOU_3 & "]、長さ[" & PI_AddStruct.SUNPOU_4 & "])"
-                FncInsertSoukoHin = gCom01_LOCK
+                FncInsertSoukoHin = Com01Err.LockErr
                 GoTo ErrExit2
             ElseIf succRet <> Com01Err.Ok Then
                 PO_ErrMsg = "商品マスタの追加に失敗しました。"
@@ -580,7 +580,7 @@ EndExit:
             ' Committing here and clearing bTranStarted keeps the Finally from rolling back a
             ' finished insert.
             If PI_CanCommit = True Then m_Com01.Commit() : bTranStarted = False
-            FncInsertSoukoHin = gCom01_OK
+            FncInsertSoukoHin = Com01Err.Ok
 
             GoTo EndExit
 
@@ -590,7 +590,7 @@ EndExit:
             PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & st.GetMethod.ReflectedType.ToString & vbCrLf & st.GetMethod.Name
             GoTo ErrExit2
         Finally
-            If FncInsertSoukoHin <> gCom01_OK And PI_CanCommit = True And bTranStarted = True Then 'トランザクションをかけた人
+            If FncInsertSoukoHin <> Com01Err.Ok And PI_CanCommit = True And bTranStarted = True Then 'トランザクションをかけた人
                 Call m_Com01.RollBack() : bTranStarted = False
             End If
         End Try
@@ -613,7 +613,7 @@ EndExit:
                               ByRef PI_CanCommit As Boolean, ByRef PO_ErrMsg As String) As Integer
 
         Dim wkHin As New gtypSoukoHin
-        FncInsertSoukoHin = gCom01_NG
+        FncInsertSoukoHin = Com01Err.Err
 
         Try
             PO_ErrMsg = ""
@@ -626,7 +626,7 @@ EndExit:
             If Me.FncInsertSoukoHin(wkHin, PI_CanCommit, PO_ErrMsg) < 0 Then GoTo ErrExit2
 
             'メニュークラスへ戻るためOKでぬける
-            FncInsertSoukoHin = gCom01_OK
+            FncInsertSoukoHin = Com01Err.Ok
 
             GoTo EndExit
 

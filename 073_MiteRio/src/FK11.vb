@@ -2391,6 +2391,9 @@ Module FK11
         Dim TEKISEI_ZAI_JUR As Decimal             ' 適正在庫重量      重量
         Dim SAIDAI_ZAI_JUR As Decimal              ' 最大在庫重量      重量
 
+        Public SAITEI_ZAI As Decimal
+        Public SAIDAI_ZAI As Decimal
+        Public TEKISEI_ZAI As Decimal
         Sub Initialize()
             KAISYA_CD = ""
             SOUKO_CD = ""
@@ -2422,6 +2425,7 @@ Module FK11
         Dim SYUKKA_JUR As Decimal                         ' 出荷重量（売上保留 ※移行は出荷重量として取扱う)
         Dim SYUKKA_NAGASA As Decimal                      ' 出荷長さ（売上保留 ※移行は出荷長さとして取扱う)
 
+        Public KANRI_NO As String
         Sub Initialize()
             SOUKO_CD = ""
             HIN_CD = ""
@@ -2448,4 +2452,247 @@ Module FK11
             MEI_SEQ = 0
         End Sub
     End Structure
+    ' Merged from 072_MiteRio/src/FK11.vb: members that callers use and this copy lacks.
+    Public Function Read_M53_SOUKO_HIN(ByVal PI_SoukoCd As String, _
+                                       ByVal PI_HinCd As String, _
+                                       ByRef PO_ZaikoM As gtypFK11ZaikoM, _
+                                       ByRef PO_ZaikoYouhi As FKDef.genmZaikoYouhi, _
+                                       ByRef PO_ErrMsg As String) As Integer
+
+        Const C_PROC_NAME As String = "Read_M53_SOUKO_HIN"
+
+        Dim intFnc_RetCD As Integer = -255
+
+        Dim enmSqlErr As Com01Def.Com01Err
+
+
+        Dim strSQL As String = ""
+        Dim cmd As System.Data.SqlClient.SqlCommand = Nothing
+        Dim reader As System.Data.SqlClient.SqlDataReader = Nothing
+        Dim dst As DataSet = Nothing
+
+        Try
+
+            PO_ErrMsg = ""
+
+            ' Outputs are reset first, so on return code 15 or an error the caller gets empty
+            ' codes, zero stock levels and NotNeed.
+            PO_ZaikoM.Initialize()
+            PO_ZaikoYouhi = FKDef.genmZaikoYouhi.NotNeed
+
+            '＜商品在庫マスタの読込＞
+
+            strSQL = ""
+            strSQL &= "SELECT "
+            strSQL &= " SHM.*, "
+            ' The LEFT JOIN keeps a stock row that has no product master row, and ISNULL turns
+            ' its missing ZAIKO_YOUHI into 0 so the enum cast below does not meet DBNull.
+            strSQL &= " ISNULL(HN.ZAIKO_YOUHI, 0) AS ZAIKO_YOUHI "
+
+            strSQL &= "FROM "
+            strSQL &= " M53_SOUKO_HIN AS SHM "
+            strSQL &= " LEFT JOIN M52_HIN AS HN ON "
+            strSQL &= "  (SHM.KAISYA_CD = HN.KAISYA_CD AND "
+            strSQL &= "   SHM.HIN_CD = HN.HIN_CD) "
+
+            strSQL &= "WHERE "
+            ' Inputs are trimmed and single quotes doubled so each value stays inside its SQL
+            ' literal.
+            strSQL &= " SHM.SOUKO_CD = " & "'" & Replace(Trim(PI_SoukoCd), "'", "''") & "'" & " AND "
+            strSQL &= " SHM.HIN_CD = " & "'" & Replace(Trim(PI_HinCd), "'", "''") & "'" & " AND "
+            ' Rows are always limited to the company code held in gstrKaiCd.
+            strSQL &= " SHM.KAISYA_CD = '" & gstrKaiCd & "' "
+
+            dst = New DataSet()
+            enmSqlErr =
+                gcnnMain.ExecuteAdapter(strSQL, dst, "")
+
+            ' Com01Err.Inv is reported as 15 (no matching data) with no message. Any other
+            ' non-zero result keeps -255 and sets the message.
+            If enmSqlErr <> 0 Then
+                If enmSqlErr = Com01Def.Com01Err.Inv Then
+                    intFnc_RetCD = 15
+                Else
+                    PO_ErrMsg = "倉庫別商品在庫マスタ、商品マスタの読み込みに失敗しました。"
+                End If
+            Else
+                ' Only the first returned row is read.
+                PO_ZaikoM.KAISYA_CD = CType(dst.Tables(0).Rows(0).Item("KAISYA_CD"), String).Trim
+                PO_ZaikoM.SOUKO_CD = CType(dst.Tables(0).Rows(0).Item("SOUKO_CD"), String).Trim
+                PO_ZaikoM.HIN_CD = CType(dst.Tables(0).Rows(0).Item("HIN_CD"), String).Trim
+                PO_ZaikoM.SAITEI_ZAI = CType(dst.Tables(0).Rows(0).Item("SAITEI_ZAI"), Decimal)
+                PO_ZaikoM.TEKISEI_ZAI = CType(dst.Tables(0).Rows(0).Item("TEKISEI_ZAI"), Decimal)
+                PO_ZaikoM.SAIDAI_ZAI = CType(dst.Tables(0).Rows(0).Item("SAIDAI_ZAI"), Decimal)
+
+                PO_ZaikoYouhi = CType(dst.Tables(0).Rows(0).Item("ZAIKO_YOUHI"), FKDef.genmZaikoYouhi)
+
+                intFnc_RetCD = 0
+            End If
+
+
+        Catch ex As Exception
+
+            ' Frame 0 of a new StackTrace is this method, so the message ends with its type
+            ' and method name.
+            Dim st As StackFrame = (New StackTrace()).GetFrame(0)
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf &
+                        st.GetMethod.ReflectedType.ToString & vbCrLf &
+                        st.GetMethod.Name
+
+        Finally
+
+            ' The DataSet is disposed on every path. A failure while disposing is swallowed so
+            ' it cannot replace the return code.
+            Try
+                If dst IsNot Nothing Then
+                    dst.Dispose()
+                    dst = Nothing
+                End If
+            Catch ex As Exception
+            End Try
+
+        End Try
+
+        ' Still -255 after an exception or a non-Inv SQL error.
+        Return intFnc_RetCD
+
+    End Function
+    Public Function GetRuikeiSum_MultJogai(ByVal PI_SoukoCd As String, _
+                     ByVal PI_HinCd As String, _
+                     ByVal PI_KanriNo As String, _
+                     ByVal PI_DenYmd_To As String, _
+                     ByRef PO_RuikeiSum As gtypFK11RuikeiSum, _
+                     ByRef PO_ErrMsg As String, _
+                     Optional ByVal PI_Jogai_DenBnrCd As String = "", _
+                     Optional ByVal PI_Jogai_DataNo As String = "", _
+                     Optional ByVal PI_DenYmd_To_Fukumu As Boolean = True,
+                     Optional ByVal PI_IsJogaiRental As Boolean = False) As Integer
+
+        ' Same query and return codes as GetRuikeiSum. Only the exclusion differs: it takes
+        ' several data numbers at once.
+        Const C_PROC_NAME As String = "GetRuikeiSum"
+
+        Dim intFnc_RetCD As Integer = -255
+        Dim enmSqlErr As Com01Def.Com01Err
+
+        Dim strSQL As String = ""
+        Dim cmd As System.Data.SqlClient.SqlCommand = Nothing
+        Dim reader As System.Data.SqlClient.SqlDataReader = Nothing
+        Dim dst As DataSet = Nothing
+
+        Try
+
+            PO_ErrMsg = ""
+            PO_RuikeiSum.Initialize()
+
+            strSQL = ""
+            strSQL &= "SELECT "
+            strSQL &= " ISNULL(SUM(SHR.SUR), 0) AS SUR, "
+            strSQL &= " ISNULL(SUM(SHR.ZEIOFF), 0) AS ZEIOFF "
+            strSQL &= "FROM "
+            strSQL &= " R31_SOUKO_HIN AS SHR "
+            strSQL &= "WHERE "
+
+            '棚卸、在庫振替済のデータは含めない
+            strSQL &= " SHR.DENKU_CD <> 'E12' AND "
+            strSQL &= " SHR.DENKU_CD <> 'E13' AND "
+
+            strSQL &= " SHR.SOUKO_CD = " & "'" & Replace(Trim(PI_SoukoCd), "'", "''") & "'" & " AND "
+            strSQL &= " SHR.HIN_CD = " & "'" & Replace(Trim(PI_HinCd), "'", "''") & "'" & " AND "
+            If PI_KanriNo <> "" Then
+                strSQL &= " SHR.KANRI_NO = " & "'" & Replace(Trim(PI_KanriNo), "'", "''") & "'" & " AND "
+            End If
+            If Trim(gunyZAIKO_KAISI_YMD) <> "" Then
+                If gunyZAIKO_KJN = FKDef.genmZaikoKjn.HaitYmd Then
+                    strSQL &= " SHR.INOUT_YMD >= " & "'" & gunyZAIKO_KAISI_YMD & "'" & " AND "
+                Else
+                    strSQL &= " SHR.DEN_YMD >= " & "'" & gunyZAIKO_KAISI_YMD & "'" & " AND "
+                End If
+
+            End If
+            If Trim(PI_DenYmd_To) <> "" Then
+                If gunyZAIKO_KJN = FKDef.genmZaikoKjn.HaitYmd Then
+                    If PI_DenYmd_To_Fukumu Then
+                        strSQL &= " SHR.INOUT_YMD <= " & "'" & Replace(PI_DenYmd_To, "'", "''") & "'" & " AND "
+                    Else
+                        strSQL &= " SHR.INOUT_YMD < " & "'" & Replace(PI_DenYmd_To, "'", "''") & "'" & " AND "
+                    End If
+                Else
+                    If PI_DenYmd_To_Fukumu Then
+                        strSQL &= " SHR.DEN_YMD <= " & "'" & Replace(PI_DenYmd_To, "'", "''") & "'" & " AND "
+                    Else
+                        strSQL &= " SHR.DEN_YMD < " & "'" & Replace(PI_DenYmd_To, "'", "''") & "'" & " AND "
+                    End If
+
+                End If
+
+            End If
+
+            ' PI_Jogai_DataNo goes into IN (...) as given, without quoting or escaping. It
+            ' must be a comma-separated list of numbers such as "101,102", and every listed
+            ' number is excluded for the given slip kind code.
+            If Trim(PI_Jogai_DenBnrCd) <> "" And PI_Jogai_DataNo <> "" Then
+
+                strSQL &= " NOT ("
+                strSQL &= " (SHR.DEN_BNR_CD = " & "'" & Replace(Trim(PI_Jogai_DenBnrCd), "'", "''") & "'" & ") AND "
+                strSQL &= " (SHR.DATA_NO IN (" & PI_Jogai_DataNo & ") ) "
+                strSQL &= " ) AND "
+
+            End If
+
+
+            If PI_IsJogaiRental = True Then
+                '商品種別（レンタル商品は除く）
+                strSQL &= " SHR.HIN_SYU_BNR = " & 0 & " AND "
+            End If
+
+            strSQL &= " SHR.KAISYA_CD = '" & gstrKaiCd & "' "
+
+            dst = New DataSet()
+            enmSqlErr =
+            gcnnMain.ExecuteAdapter(strSQL, dst, "")
+
+            ' Inv again yields 0 with zero totals.
+            If enmSqlErr <> 0 Then
+                If enmSqlErr = Com01Def.Com01Err.Inv Then
+                    intFnc_RetCD = 0
+                Else
+                    PO_ErrMsg = "倉庫商品累計の読み込みに失敗しました。"
+                End If
+
+            Else
+
+                PO_RuikeiSum.SOUKO_CD = Trim(PI_SoukoCd)
+                PO_RuikeiSum.HIN_CD = Trim(PI_HinCd)
+                PO_RuikeiSum.KANRI_NO = Trim(PI_KanriNo)
+
+                PO_RuikeiSum.SUR = CType(dst.Tables(0).Rows(0).Item("SUR"), Decimal)
+                PO_RuikeiSum.ZEIOFF = CType(dst.Tables(0).Rows(0).Item("ZEIOFF"), Decimal)
+
+                intFnc_RetCD = 0
+
+            End If
+
+        Catch ex As Exception
+
+            Dim st As StackFrame = (New StackTrace()).GetFrame(0)
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf &
+                        st.GetMethod.ReflectedType.ToString & vbCrLf &
+                        st.GetMethod.Name
+
+        Finally
+
+            Try
+                If dst IsNot Nothing Then
+                    dst.Dispose()
+                    dst = Nothing
+                End If
+            Catch ex As Exception
+            End Try
+
+        End Try
+
+        GetRuikeiSum_MultJogai = intFnc_RetCD
+
+    End Function
 End Module

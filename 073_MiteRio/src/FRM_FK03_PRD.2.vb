@@ -62,7 +62,7 @@ Partial Public Class FRM_FK03_PRD
 
     Private Function MyInitialize(ByRef PO_ErrMsg As String) As Integer     ' PO_ErrMsg: エラーメッセージ
 
-        Dim iRtn As Integer = INT_UNDEFINED
+        Dim iRtn As Integer = Com01Def.FUNCTION_UNDEF_ERR_CODE
         '-255: 初期値
         MyInitialize = -255
         Try
@@ -97,16 +97,16 @@ Partial Public Class FRM_FK03_PRD
             spd1_Main.AutoGenerateColumns = False
             spd1_Main.DataAutoCellTypes = False
             spd1_Main.DataAutoSizeColumns = False
-            spd1_Main.ColumnCount = colIdx.colcount_max
-            For C = 0 To colIdx.colcount_max - 1
+            spd1_Main.ColumnCount = colIdx.ColCnt
+            For C = 0 To colIdx.ColCnt - 1
                 ' Each column binds to the data field named after its colIdx member. Result column
                 ' names must match those names exactly, or the column stays empty.
                 spd1_Main.Columns(C).DataField = CType(C, colIdx).ToString
-                If C = colIdx.SuryouDntiTV Then
+                If C = colIdx.INSU Then
                     ' This cast assumes the column already has a CurrencyCellType. Any other cell
                     ' type throws, and initialization then ends in the Catch below.
                     CType(spd1_Main.Columns(C).CellType, CurrencyCellType).DecimalPlaces = gKetaSUR_SYOSU_DISP
-                ElseIf C = colIdx.JuryouDntiTV Then
+                ElseIf C = colIdx.JUR Then
                     CType(spd1_Main.Columns(C).CellType, CurrencyCellType).DecimalPlaces = gKetaJUR_SYOSU_DISP
                 End If
             Next
@@ -119,11 +119,11 @@ Partial Public Class FRM_FK03_PRD
 
             '      コンテキスト・メニュー (Ctl_Generalで定義済み)
             '      (1) 事業所
-            If SetShortcutsAll(PO_ErrMsg) <> RTN_OK Then
+            If SetShortcutsAll(PO_ErrMsg) <> Com01Def.C_OK Then
                 Exit Function
             End If
 
-            If FK04_SetCombo_Jigyou(True, PO_ErrMsg, Me.cboJigyou) < RTN_OK Then Exit Function
+            If FK04_SetCombo_Jigyou(True, PO_ErrMsg, Me.cboJigyou) < Com01Def.C_OK Then Exit Function
 
             '★デフォルトチェック
             Me.chkPrdState_Mi.Checked = True
@@ -137,24 +137,24 @@ Partial Public Class FRM_FK03_PRD
 
             '******伝票区分に応じて表示の制御
             iRtn = DispSetting_By_DenpyoKinou(PO_ErrMsg) '変動する
-            If iRtn <> RTN_OK Then Exit Function
+            If iRtn <> Com01Def.C_OK Then Exit Function
 
             'ログデータ表示の制御
-            If m_InitialCond.Default_LogData = gtypYesNo.No Then
+            If m_InitialCond.Default_LogData = genmFK03PRDInitialCond_LogData.OutOfUse Then
                 Me.lblLogData_Title.Visible = False '見せたいけど無効にする仕様
                 With Me.pnlLogData
                     .Enabled = False
                     .Visible = False
                 End With
                 ' The log column follows the visibility of the log filter.
-                spd1_Main.Columns(colIdx.LogTV).Visible = False
+                spd1_Main.Columns(colIdx.LOG_FL_Dsp).Visible = False
             Else
                 Me.lblLogData_Title.Visible = True
                 With Me.pnlLogData
                     .Enabled = True
                     .Visible = True
                 End With
-                spd1_Main.Columns(colIdx.LogTV).Visible = True
+                spd1_Main.Columns(colIdx.LOG_FL_Dsp).Visible = True
             End If
 
             ' Select-all and select-none make sense only when several rows can be chosen.
@@ -176,7 +176,7 @@ Partial Public Class FRM_FK03_PRD
 
             Me.lblSrsrchTop.Text = ""
 
-            MyInitialize = RTN_OK
+            MyInitialize = Com01Def.C_OK
 
         Catch ex As Exception
             Dim SF As StackFrame = New StackTrace().GetFrame(0)
@@ -211,13 +211,13 @@ Partial Public Class FRM_FK03_PRD
             '列幅の復元
             RestoreColWidth()
 
-            If ShrinkJoken2Panel(sErrMsg) <> RTN_OK Then
+            If ShrinkJoken2Panel(sErrMsg) <> Com01Def.C_OK Then
                 MessageBox.Show(sErrMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             End If
             DispJoken2(m_IsDispJoken2)
             '前回終了時の 本 Form の Size 復元
             '（ただし、本 Form 上では最小化不採用のこと・・再呼び出しできなくなる・・）
-            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, "WindowState", sBuf) = RTN_OK _
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, "WindowState", sBuf) = Com01Def.C_OK _
             AndAlso IsNumeric(sBuf) Then
                 ' Only values other than Normal and Maximized restore the saved position and size.
                 ' A saved Normal state ignores the stored coordinates and places the form at the
@@ -230,19 +230,19 @@ Partial Public Class FRM_FK03_PRD
                     Case Else
                         ' Each stored coordinate is applied on its own, only when it reads as a
                         ' number. A missing or bad key leaves that one dimension as designed.
-                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenLeft", sBuf) = RTN_OK _
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenLeft", sBuf) = Com01Def.C_OK _
                         AndAlso IsNumeric(sBuf) Then
                             Me.Left = CInt(sBuf)
                         End If
-                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenTop", sBuf) = RTN_OK _
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenTop", sBuf) = Com01Def.C_OK _
                         AndAlso IsNumeric(sBuf) Then
                             Me.Top = CInt(sBuf)
                         End If
-                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenWidth", sBuf) = RTN_OK _
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenWidth", sBuf) = Com01Def.C_OK _
                         AndAlso IsNumeric(sBuf) Then
                             Me.Width = CInt(sBuf)
                         End If
-                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenHeight", sBuf) = RTN_OK _
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenHeight", sBuf) = Com01Def.C_OK _
                         AndAlso IsNumeric(sBuf) Then
                             Me.Height = CInt(sBuf)
                         End If

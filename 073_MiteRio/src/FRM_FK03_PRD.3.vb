@@ -79,7 +79,7 @@ Partial Public Class FRM_FK03_PRD
                 '処理なし
             Case Else
                 '明示的にクローズなら[戻る]処理として終了
-                If Not m_SansyoInfo.LetFormClose Then
+                If Not FK03PRD.m_SansyoInfo.LetFormClose Then
                     '開かれた時の選択行を記録
                     With spd1_Main
                         If m_InitialCond.CanMultiSelect Then

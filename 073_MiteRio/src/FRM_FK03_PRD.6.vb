@@ -17,9 +17,12 @@ Partial Public Class FRM_FK03_PRD
     ''' </summary>
     Private Const C_PRDDSP_PGID As String = "D61S"                             '生産参照のPGID
     Private Const C_PRDDSP_EXENAME As String = "FkHb_D61S.exe"                 '生産参照の実行ファイル名
+    ''' <summary>Spread's index -1: Columns(-1) / Rows(-1) stand for all columns / all rows.</summary>
+    Private Const SS_ALLCOLUMS As Integer = -1
+    Private Const SS_ALLROWS As Integer = -1
 
     ''' <summary>
-    ''' The member order sets the grid column positions, and ColCnt is the column count (13). Insert
+    ''' The member order sets the grid column positions, and ColCnt is the column count (14). Insert
     ''' new columns before ColCnt.
     ''' </summary>
     Private Enum colIdx As Integer
@@ -49,6 +52,11 @@ Partial Public Class FRM_FK03_PRD
         LINE_CNT
         ''' <summary>入力者 表示</summary>
         INPMAN_RM
+        ''' <summary>
+        ''' 伝票区分: MyInitialize binds it and always hides it. The production search returns no
+        ''' slip type, so the column stays empty.
+        ''' </summary>
+        DenKbnTV
 
         '列数
         ColCnt

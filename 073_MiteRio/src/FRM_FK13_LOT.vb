@@ -198,7 +198,7 @@ Public Class FRM_FK13_LOT
                 .SelectedIndex = 0
             End With
 
-            With m_SansyoInfo
+            With FK13Lot.m_SansyoInfo
 
                 txtLotNo_Aimai.Text = .LOT_NO_Aimai
 
@@ -247,11 +247,11 @@ Public Class FRM_FK13_LOT
                 chkJurZanDisp.Checked = False
             End If
 
-            If m_SansyoInfo.bSearchHinLocked = True Then
+            If FK13Lot.m_SansyoInfo.bSearchHinLocked = True Then
                 txtHinCd.Enabled = False
             End If
 
-            If m_SansyoInfo.bSearchSoukoLocked = True Then
+            If FK13Lot.m_SansyoInfo.bSearchSoukoLocked = True Then
                 txtSoukoCd.Enabled = False
             End If
 
@@ -374,7 +374,7 @@ Public Class FRM_FK13_LOT
             Return
         End If
 
-        With m_SansyoInfo
+        With FK13Lot.m_SansyoInfo
             If .CanSelect Then
                 If e.NewRow = spd1_Main.RowCount - 1 Then
                     btnSelect.Enabled = False
@@ -517,7 +517,7 @@ Public Class FRM_FK13_LOT
 
             End With
 
-            With m_SansyoInfo
+            With FK13Lot.m_SansyoInfo
                 '選択行に戻す
                 If PI_List.Count > 0 Then
                     ' Restores the lot the caller asked for, or falls back to the first row. With
@@ -548,7 +548,7 @@ Public Class FRM_FK13_LOT
             ' Select is enabled only when the caller allows selection and the starting row's lot
             ' has CanSelect set.
             btnSelect.Enabled = False
-            If m_SansyoInfo.CanSelect Then
+            If FK13Lot.m_SansyoInfo.CanSelect Then
                 If nRowIN >= 0 Then
                     If PI_List(nRowIN).CanSelect Then
                         btnSelect.Enabled = True
@@ -587,7 +587,7 @@ Public Class FRM_FK13_LOT
                 End If
             End With
 
-            If m_SansyoInfo.CanSelect = False Then
+            If FK13Lot.m_SansyoInfo.CanSelect = False Then
                 Exit Try
             End If
 
@@ -598,7 +598,7 @@ Public Class FRM_FK13_LOT
             ' must stay in the same order as m_LotLst.
             Lot = m_LotLst(spd1_Main.ActiveRowIndex)
 
-            With m_SansyoInfo
+            With FK13Lot.m_SansyoInfo
                 .IsSelected = True
                 .SelLot.HIN_CD = Lot.HIN_CD
                 .SelLot.SOUKO_CD = Lot.SOUKO_CD
@@ -651,7 +651,7 @@ Public Class FRM_FK13_LOT
             m_LotLst = New List(Of FK13Lot.gtypFK13LotMeisai)
             m_LotLst.Clear()
 
-            With m_Joken
+            With FK13Lot.m_Joken
                 .LOT_NO_Aimai = Me.txtLotNo_Aimai.Text
                 .HIN_CD = txtHinCd.Text
                 .SOUKO_CD = txtSoukoCd.Text
@@ -661,7 +661,7 @@ Public Class FRM_FK13_LOT
                 .SUNPOU_2 = txtSunpou2.Value
                 .SUNPOU_3 = txtSunpou3.Value
                 .SUNPOU_4 = txtSunpou4.Value
-                .dtMainSpdInfo = m_SansyoInfo.dtMainSpdInfo
+                .dtMainSpdInfo = FK13Lot.m_SansyoInfo.dtMainSpdInfo
                 ' An unexpected combo index falls back to Up.
                 Select Case cboUpDown.SelectedIndex
                     Case updownFl.Down
@@ -672,18 +672,18 @@ Public Class FRM_FK13_LOT
                         .UPDOWN_FL = FK13Lot.updownFl.Up
                 End Select
 
-                .DENKU_CD = m_SansyoInfo.DENKU_CD
-                .DEN_YMD = m_SansyoInfo.DEN_YMD
-                .LOT_RENBAN = m_SansyoInfo.LOT_RENBAN
-                .KeyDownF3 = m_SansyoInfo.KeyDownF3
-                .SearchLotNo = m_SansyoInfo.SearchLotNo
-                .JogaiDenBnrCd = m_SansyoInfo.JogaiDenBnrCd
-                .JogaiDataNo = m_SansyoInfo.JogaiDataNo
+                .DENKU_CD = FK13Lot.m_SansyoInfo.DENKU_CD
+                .DEN_YMD = FK13Lot.m_SansyoInfo.DEN_YMD
+                .LOT_RENBAN = FK13Lot.m_SansyoInfo.LOT_RENBAN
+                .KeyDownF3 = FK13Lot.m_SansyoInfo.KeyDownF3
+                .SearchLotNo = FK13Lot.m_SansyoInfo.SearchLotNo
+                .JogaiDenBnrCd = FK13Lot.m_SansyoInfo.JogaiDenBnrCd
+                .JogaiDataNo = FK13Lot.m_SansyoInfo.JogaiDataNo
             End With
 
 
             ' A negative result skips the merge and grid refresh; strErrmsg is shown in Finally.
-            If GetAllLotZaiko(m_Joken.SOUKO_CD, m_Joken.HIN_CD, DataLst, strErrmsg, m_Joken.SUNPOU_1, m_Joken.SUNPOU_2, m_Joken.SUNPOU_3, m_Joken.SUNPOU_4, m_Joken.SearchLotNo, m_Joken.LOT_NO_Aimai, m_Joken.KOUSYU_CD, m_Joken.KEIJOU_CD, m_Joken.JogaiDenBnrCd, m_Joken.JogaiDataNo) < 0 Then
+            If GetAllLotZaiko(FK13Lot.m_Joken.SOUKO_CD, FK13Lot.m_Joken.HIN_CD, DataLst, strErrmsg, FK13Lot.m_Joken.SUNPOU_1, FK13Lot.m_Joken.SUNPOU_2, FK13Lot.m_Joken.SUNPOU_3, FK13Lot.m_Joken.SUNPOU_4, FK13Lot.m_Joken.SearchLotNo, FK13Lot.m_Joken.LOT_NO_Aimai, FK13Lot.m_Joken.KOUSYU_CD, FK13Lot.m_Joken.KEIJOU_CD, FK13Lot.m_Joken.JogaiDenBnrCd, FK13Lot.m_Joken.JogaiDataNo) < 0 Then
                 Exit Try
             End If
 
@@ -692,24 +692,24 @@ Public Class FRM_FK13_LOT
                 record.CanSelect = True
                 DataLst(i) = record
 
-                For j As Integer = 0 To m_Joken.dtMainSpdInfo.Rows.Count - 1
+                For j As Integer = 0 To FK13Lot.m_Joken.dtMainSpdInfo.Rows.Count - 1
                     ' Matching uses the search warehouse and item codes rather than the lot's own
                     ' codes. Table values are trimmed before comparing.
-                    If m_Joken.SOUKO_CD = CType(m_Joken.dtMainSpdInfo.Rows(j)("SOUKO_CD"), String).Trim AndAlso _
-                            m_Joken.HIN_CD = CType(m_Joken.dtMainSpdInfo.Rows(j)("HIN_CD"), String).Trim AndAlso _
-                            DataLst(i).SUNPOU_1 = CType(m_Joken.dtMainSpdInfo.Rows(j)("SUNPOU_1"), Decimal) AndAlso _
-                            DataLst(i).SUNPOU_2 = CType(m_Joken.dtMainSpdInfo.Rows(j)("SUNPOU_2"), Decimal) AndAlso _
-                            DataLst(i).SUNPOU_3 = CType(m_Joken.dtMainSpdInfo.Rows(j)("SUNPOU_3"), Decimal) AndAlso _
-                            DataLst(i).SUNPOU_4 = CType(m_Joken.dtMainSpdInfo.Rows(j)("SUNPOU_4"), Decimal) AndAlso _
-                            DataLst(i).LOT_RENBAN = CType(m_Joken.dtMainSpdInfo.Rows(j)("LOT_RENBAN"), Integer) Then
+                    If FK13Lot.m_Joken.SOUKO_CD = CType(FK13Lot.m_Joken.dtMainSpdInfo.Rows(j)("SOUKO_CD"), String).Trim AndAlso _
+                            FK13Lot.m_Joken.HIN_CD = CType(FK13Lot.m_Joken.dtMainSpdInfo.Rows(j)("HIN_CD"), String).Trim AndAlso _
+                            DataLst(i).SUNPOU_1 = CType(FK13Lot.m_Joken.dtMainSpdInfo.Rows(j)("SUNPOU_1"), Decimal) AndAlso _
+                            DataLst(i).SUNPOU_2 = CType(FK13Lot.m_Joken.dtMainSpdInfo.Rows(j)("SUNPOU_2"), Decimal) AndAlso _
+                            DataLst(i).SUNPOU_3 = CType(FK13Lot.m_Joken.dtMainSpdInfo.Rows(j)("SUNPOU_3"), Decimal) AndAlso _
+                            DataLst(i).SUNPOU_4 = CType(FK13Lot.m_Joken.dtMainSpdInfo.Rows(j)("SUNPOU_4"), Decimal) AndAlso _
+                            DataLst(i).LOT_RENBAN = CType(FK13Lot.m_Joken.dtMainSpdInfo.Rows(j)("LOT_RENBAN"), Integer) Then
 
                         ' Replaces the saved quantities with the ones being edited on the calling
                         ' screen. For example, JituSur 10 with SUM_Old_INSU 3 and SUM_New_INSU 5
                         ' gives 12. When several rows match, the changes add up.
-                        record.JituSur -= CType(m_Joken.dtMainSpdInfo.Rows(j)("SUM_Old_INSU"), Decimal)
-                        record.JituJur -= CType(m_Joken.dtMainSpdInfo.Rows(j)("SUM_Old_JUR"), Decimal)
-                        record.JituSur += CType(m_Joken.dtMainSpdInfo.Rows(j)("SUM_New_INSU"), Decimal)
-                        record.JituJur += CType(m_Joken.dtMainSpdInfo.Rows(j)("SUM_New_JUR"), Decimal)
+                        record.JituSur -= CType(FK13Lot.m_Joken.dtMainSpdInfo.Rows(j)("SUM_Old_INSU"), Decimal)
+                        record.JituJur -= CType(FK13Lot.m_Joken.dtMainSpdInfo.Rows(j)("SUM_Old_JUR"), Decimal)
+                        record.JituSur += CType(FK13Lot.m_Joken.dtMainSpdInfo.Rows(j)("SUM_New_INSU"), Decimal)
+                        record.JituJur += CType(FK13Lot.m_Joken.dtMainSpdInfo.Rows(j)("SUM_New_JUR"), Decimal)
                         ' The adjusted record is stored back into DataLst after each change, so
                         ' the next matching row builds on it.
                         DataLst(i) = record
@@ -718,55 +718,55 @@ Public Class FRM_FK13_LOT
                 Next
             Next
             '新規追加データ内
-            For j As Integer = 0 To m_Joken.dtMainSpdInfo.Rows.Count - 1
+            For j As Integer = 0 To FK13Lot.m_Joken.dtMainSpdInfo.Rows.Count - 1
                 'updateを押せない状態
-                If CType(m_Joken.dtMainSpdInfo.Rows(j)("NEW_LOT_RENBAN"), Decimal) < 0 Then
+                If CType(FK13Lot.m_Joken.dtMainSpdInfo.Rows(j)("NEW_LOT_RENBAN"), Decimal) < 0 Then
                     ' Rows with NEW_LOT_RENBAN below zero are added as lots of their own, with the
                     ' new quantities as stock. CanSelect False lets them be shown but never
                     ' chosen.
                     record.Initialize()
 
 
-                    record.LOT_NO = CType(m_Joken.dtMainSpdInfo.Rows(j)("LOT_NO"), String)
-                    record.LOT_RENBAN = CType(m_Joken.dtMainSpdInfo.Rows(j)("LOT_RENBAN"), Integer)
-                    record.SUNPOU_1 = CType(m_Joken.dtMainSpdInfo.Rows(j)("SUNPOU_1"), Decimal)
-                    record.SUNPOU_2 = CType(m_Joken.dtMainSpdInfo.Rows(j)("SUNPOU_2"), Decimal)
-                    record.SUNPOU_3 = CType(m_Joken.dtMainSpdInfo.Rows(j)("SUNPOU_3"), Decimal)
-                    record.SUNPOU_4 = CType(m_Joken.dtMainSpdInfo.Rows(j)("SUNPOU_4"), Decimal)
-                    record.KIKAKU = CType(m_Joken.dtMainSpdInfo.Rows(j)("KIKAKU"), String)
-                    record.BIKOU = CType(m_Joken.dtMainSpdInfo.Rows(j)("BIKOU"), String)
-                    record.MILL_NO = CType(m_Joken.dtMainSpdInfo.Rows(j)("MILL_NO"), String)
-                    record.LOT_IN_YMD = CType(m_Joken.dtMainSpdInfo.Rows(j)("LOT_IN_YMD"), String)
-                    record.LOT_SUR_GENTANKA = CType(m_Joken.dtMainSpdInfo.Rows(j)("LOT_SUR_GENTANKA"), Decimal)
-                    record.LOT_JUR_GENTANKA = CType(m_Joken.dtMainSpdInfo.Rows(j)("LOT_JUR_GENTANKA"), Decimal)
-                    record.JituSur = CType(m_Joken.dtMainSpdInfo.Rows(j)("SUM_New_INSU"), Decimal)
-                    record.JituJur = CType(m_Joken.dtMainSpdInfo.Rows(j)("SUM_New_JUR"), Decimal)
+                    record.LOT_NO = CType(FK13Lot.m_Joken.dtMainSpdInfo.Rows(j)("LOT_NO"), String)
+                    record.LOT_RENBAN = CType(FK13Lot.m_Joken.dtMainSpdInfo.Rows(j)("LOT_RENBAN"), Integer)
+                    record.SUNPOU_1 = CType(FK13Lot.m_Joken.dtMainSpdInfo.Rows(j)("SUNPOU_1"), Decimal)
+                    record.SUNPOU_2 = CType(FK13Lot.m_Joken.dtMainSpdInfo.Rows(j)("SUNPOU_2"), Decimal)
+                    record.SUNPOU_3 = CType(FK13Lot.m_Joken.dtMainSpdInfo.Rows(j)("SUNPOU_3"), Decimal)
+                    record.SUNPOU_4 = CType(FK13Lot.m_Joken.dtMainSpdInfo.Rows(j)("SUNPOU_4"), Decimal)
+                    record.KIKAKU = CType(FK13Lot.m_Joken.dtMainSpdInfo.Rows(j)("KIKAKU"), String)
+                    record.BIKOU = CType(FK13Lot.m_Joken.dtMainSpdInfo.Rows(j)("BIKOU"), String)
+                    record.MILL_NO = CType(FK13Lot.m_Joken.dtMainSpdInfo.Rows(j)("MILL_NO"), String)
+                    record.LOT_IN_YMD = CType(FK13Lot.m_Joken.dtMainSpdInfo.Rows(j)("LOT_IN_YMD"), String)
+                    record.LOT_SUR_GENTANKA = CType(FK13Lot.m_Joken.dtMainSpdInfo.Rows(j)("LOT_SUR_GENTANKA"), Decimal)
+                    record.LOT_JUR_GENTANKA = CType(FK13Lot.m_Joken.dtMainSpdInfo.Rows(j)("LOT_JUR_GENTANKA"), Decimal)
+                    record.JituSur = CType(FK13Lot.m_Joken.dtMainSpdInfo.Rows(j)("SUM_New_INSU"), Decimal)
+                    record.JituJur = CType(FK13Lot.m_Joken.dtMainSpdInfo.Rows(j)("SUM_New_JUR"), Decimal)
                     record.CanSelect = False
 
                     '寸法検索
                     '寸法が入力されていない場合は入力せず行う。
-                    If (m_Joken.SUNPOU_1 = 0) OrElse record.SUNPOU_1 = m_Joken.SUNPOU_1 Then
+                    If (FK13Lot.m_Joken.SUNPOU_1 = 0) OrElse record.SUNPOU_1 = FK13Lot.m_Joken.SUNPOU_1 Then
                         ' A dimension condition of 0 means no filter on that dimension.
-                        If (m_Joken.SUNPOU_2 = 0) OrElse record.SUNPOU_2 = m_Joken.SUNPOU_2 Then
-                            If (m_Joken.SUNPOU_3 = 0) OrElse record.SUNPOU_3 = m_Joken.SUNPOU_3 Then
+                        If (FK13Lot.m_Joken.SUNPOU_2 = 0) OrElse record.SUNPOU_2 = FK13Lot.m_Joken.SUNPOU_2 Then
+                            If (FK13Lot.m_Joken.SUNPOU_3 = 0) OrElse record.SUNPOU_3 = FK13Lot.m_Joken.SUNPOU_3 Then
                                 ' Length (SUNPOU_4) is compared by UPDOWN_FL. Equal needs the same
                                 ' length, Down keeps lengths up to the condition, and Up keeps
                                 ' lengths from it upward. With condition 6000 and Up, 6000 and
                                 ' 6500 are kept and 5500 is dropped.
-                                If (m_Joken.SUNPOU_4 <> 0) Then
-                                    Select Case m_Joken.UPDOWN_FL
+                                If (FK13Lot.m_Joken.SUNPOU_4 <> 0) Then
+                                    Select Case FK13Lot.m_Joken.UPDOWN_FL
                                         Case FK13Lot.updownFl.Equal
-                                            If record.SUNPOU_4 <> m_Joken.SUNPOU_4 Then
+                                            If record.SUNPOU_4 <> FK13Lot.m_Joken.SUNPOU_4 Then
                                                 '等しくなければ表示しない
                                                 Continue For
                                             End If
                                         Case FK13Lot.updownFl.Down
                                             '大きい場合表示しない
-                                            If record.SUNPOU_4 > m_Joken.SUNPOU_4 Then
+                                            If record.SUNPOU_4 > FK13Lot.m_Joken.SUNPOU_4 Then
                                                 Continue For
                                             End If
                                         Case Else
-                                            If record.SUNPOU_4 < m_Joken.SUNPOU_4 Then
+                                            If record.SUNPOU_4 < FK13Lot.m_Joken.SUNPOU_4 Then
                                                 Continue For
                                             End If
                                     End Select
@@ -788,21 +788,21 @@ Public Class FRM_FK13_LOT
                 ' With the zero-stock checkbox off and no F3 search, a count-managed lot with
                 ' positive piece stock is kept without the date checks below.
                 If chkJurZanDisp.Checked = False And _
-                    m_Joken.KeyDownF3 = False And _
-                    (m_Joken.SUR_KANRI_KBN = FKDef.genmSurKanriKbn.KanriSur AndAlso
+                    FK13Lot.m_Joken.KeyDownF3 = False And _
+                    (FK13Lot.m_Joken.SUR_KANRI_KBN = FKDef.genmSurKanriKbn.KanriSur AndAlso
                     DataLst(i).JituSur > 0) Then
                     Continue For
                 End If
 
                 ' A weight-managed lot with positive weight stock is always kept.
-                If m_Joken.SUR_KANRI_KBN = FKDef.genmSurKanriKbn.KanriJur AndAlso
+                If FK13Lot.m_Joken.SUR_KANRI_KBN = FKDef.genmSurKanriKbn.KanriJur AndAlso
                     DataLst(i).JituJur > 0 Then
                     Continue For
                 End If
 
                 '零在庫
                 If chkJurZanDisp.Checked = True And _
-                    m_Joken.KeyDownF3 = False And _
+                    FK13Lot.m_Joken.KeyDownF3 = False And _
                     Not (DataLst(i).JituSur = 0 And DataLst(i).JituJur = 0) Then
                     ' With the checkbox on and no F3 search, any lot whose piece or weight stock
                     ' is not zero is kept. Only lots at zero in both go on to the checks below.
@@ -814,14 +814,14 @@ Public Class FRM_FK13_LOT
                     ' A lot reaching here is removed unless its LOT_RENBAN is 0 or equals the
                     ' caller's LOT_RENBAN, so the caller's current lot stays listed whatever its
                     ' stock.
-                    If m_Joken.LOT_RENBAN = 0 OrElse DataLst(i).LOT_RENBAN <> m_Joken.LOT_RENBAN Then
+                    If FK13Lot.m_Joken.LOT_RENBAN = 0 OrElse DataLst(i).LOT_RENBAN <> FK13Lot.m_Joken.LOT_RENBAN Then
                         '伝票検索以外は下限がある
-                        If m_Joken.KeyDownF3 = True Then
+                        If FK13Lot.m_Joken.KeyDownF3 = True Then
                             ' For an F3 search the window starts gunyNISSU_LOT_DISP days before
                             ' DEN_YMD. With 30 days, a lot that came in 31 days before the slip
                             ' date is removed. The yyyyMMdd strings compare in date order, so
                             ' LOT_IN_YMD must hold that form.
-                            Dim dt As DateTime = DateTime.Parse(Com06_DayFmt(m_Joken.DEN_YMD))
+                            Dim dt As DateTime = DateTime.Parse(Com06_DayFmt(FK13Lot.m_Joken.DEN_YMD))
                             Dim strA_MinDate As String = ""
 
                             dt = dt.AddDays(gunyNISSU_LOT_DISP * -1)
@@ -831,19 +831,19 @@ Public Class FRM_FK13_LOT
                             ' stock under count management, or positive weight stock when
                             ' SUR_KANRI_KBN is 2.
                             If DataLst(i).LOT_IN_YMD < strA_MinDate Or
-                                    (m_Joken.SUR_KANRI_KBN = FKDef.genmSurKanriKbn.KanriSur AndAlso
+                                    (FK13Lot.m_Joken.SUR_KANRI_KBN = FKDef.genmSurKanriKbn.KanriSur AndAlso
                                      DataLst(i).JituSur > 0) Or
-                                    (m_Joken.SUR_KANRI_KBN = CType(2, FKDef.genmSurKanriKbn) AndAlso
+                                    (FK13Lot.m_Joken.SUR_KANRI_KBN = CType(2, FKDef.genmSurKanriKbn) AndAlso
                                      DataLst(i).JituJur > 0) Then
                                 'ロット日付が取得範囲外の場合
                                 DataLst.RemoveAt(i)
                             End If
                         Else
                             '発注または産管 (521,511)
-                            If m_Joken.DENKU_CD = "511" Or m_Joken.DENKU_CD = "521" Then
+                            If FK13Lot.m_Joken.DENKU_CD = "511" Or FK13Lot.m_Joken.DENKU_CD = "521" Then
                                 ' Slip types 511 and 521 keep lots inside the same day window.
                                 ' Every other slip type removes them.
-                                Dim dt As DateTime = DateTime.Parse(Com06_DayFmt(m_Joken.DEN_YMD))
+                                Dim dt As DateTime = DateTime.Parse(Com06_DayFmt(FK13Lot.m_Joken.DEN_YMD))
                                 Dim strA_MinDate As String = ""
 
                                 dt = dt.AddDays(gunyNISSU_LOT_DISP * -1)

@@ -358,7 +358,7 @@ Partial Public Class CLS_D65_Mac
             .Hin_JUR_HGEN_TNK_NUKI = PI_dr.Item("Hin_JUR_HGEN_TNK_NUKI")        ' (M02)品_重量_変更前原単価抜き
             .Hin_SUR_ZAI_TNK = PI_dr.Item("Hin_SUR_ZAI_TNK")                    ' (M02)品_数量_材料単価
             .Hin_JUR_ZAI_TNK = PI_dr.Item("Hin_JUR_ZAI_TNK")                    ' (M02)品_重量_材料単価
-            .Hin_ZAIKO_YOUHI = CType(PI_dr.Item("Hin_ZAIKO_YOUHI"), FKDef.StockNeedFlag)       ' (M02)品_在庫要否
+            .Hin_ZAIKO_YOUHI = CType(PI_dr.Item("Hin_ZAIKO_YOUHI"), FKDef.genmZaikoYouhi)       ' (M02)品_在庫要否
             .Hin_GENKA_HOU = CType(PI_dr.Item("Hin_GENKA_HOU"), FKDef.genmGenkaHou)            ' (M02)品_原価方法
             .Hin_SUR_KANRI_KBN = CType(PI_dr.Item("Hin_SUR_KANRI_KBN"), FKDef.genmSurKanriKbn) ' (M02)品_数量管理区分
             .Hin_KNG_HSU_FL = CType(PI_dr.Item("Hin_KNG_HSU_FL"), FKDef.genmKngHsuFl)          ' (M02)品_金額端数フラグ

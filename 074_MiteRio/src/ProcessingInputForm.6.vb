@@ -47,7 +47,7 @@ Partial Public Class ProcessingInputForm
 
                 '担当者検索画面表示
                 If FK02_Search_Tanto(txtTanCd.Text, _
-                                True, StaffUsageFilter.SiyoOn, "", m_sKnskInitJigyouCd) = RTN_OK Then
+                                True, StaffUsageFilter.SiyoOn, "", m_sKnskInitJigyouCd) = Com01Def.C_OK Then
 
                     '固有処理（選択した検索値を項目に反映する）
                     '担当者に変更があれば、再検索モードチェンジ可能
@@ -91,7 +91,7 @@ Partial Public Class ProcessingInputForm
         If Me.txtTanCd.Modified = True Then       ' 訂正されているか？
             If Me.txtTanCd.Text <> "" Then
                 If FK02_Search_Tanto(Me.txtTanCd.Text, _
-                                    False, StaffUsageFilter.SiyoOn, "", "") = RTN_OK Then
+                                    False, StaffUsageFilter.SiyoOn, "", "") = Com01Def.C_OK Then
 
                     Me.m_Tanto = gusrFK02_Tanto
 
@@ -155,7 +155,7 @@ Partial Public Class ProcessingInputForm
                 End If
 
                 If FK02_Search_Nounyusaki("", txtNounyuCd.Text, _
-                                            True, StaffUsageFilter.SiyoOn, sJigyouCd) = RTN_OK Then
+                                            True, StaffUsageFilter.SiyoOn, sJigyouCd) = Com01Def.C_OK Then
 
                     '固有処理（選択した検索値を項目に反映する）
                     '納入先に変更があれば、再検索モードチェンジ可能
@@ -196,7 +196,7 @@ Partial Public Class ProcessingInputForm
             If Me.txtNounyuCd.Text <> "" Then
                 ' A typed code is looked up without the JIGYOU_CD that the F4 search may pass.
                 If FK02_Search_Nounyusaki("", Me.txtNounyuCd.Text, _
-                                            False, StaffUsageFilter.SiyoOn, "") = RTN_OK Then
+                                            False, StaffUsageFilter.SiyoOn, "") = Com01Def.C_OK Then
                     With gusrFK02_Nounyu
                         Me.txtNounyuCd.Text = .NOUNYU_CD
                         Me.txtNounyuNm1.Text = .NOUNYU_NM1
@@ -423,7 +423,7 @@ Partial Public Class ProcessingInputForm
                             ' Exit Sub inside the Try skips the FncItiranKeyDown forwarding at the
                             ' end. Finally still runs but shows nothing, since pErrMsg is still
                             ' empty.
-                            If lRet <> RTN_OK Then
+                            If lRet <> Com01Def.C_OK Then
                                 Exit Sub        '検索画面でキャンセル押下の場合終了
                             Else
                                 m_MeisaiInput_Hin = gusrFK02_Hin
@@ -454,7 +454,7 @@ Partial Public Class ProcessingInputForm
                             ' The lot screen opens even for a read-only cell because bEditable is
                             ' passed to it, but the chosen lot is written back only when the cell
                             ' is editable.
-                            If bEditable = False OrElse lRet <> RTN_OK Then
+                            If bEditable = False OrElse lRet <> Com01Def.C_OK Then
                                 Exit Sub        '検索画面でキャンセル押下の場合終了
 
                             Else
@@ -490,7 +490,7 @@ Partial Public Class ProcessingInputForm
                             GlobalSettings.FK01_FncToTopGamen(Me.Handle, "")
 
 
-                            If lRet = RTN_OK Then
+                            If lRet = Com01Def.C_OK Then
                                 m_MeisaiInput_JLineNo = pJyutyuIn
 
                                 With txtEditorStr_Cd
@@ -558,7 +558,7 @@ Partial Public Class ProcessingInputForm
                                             0, _
                                             0, _
                                             0)
-                                If lRet = RTN_OK Then
+                                If lRet = Com01Def.C_OK Then
                                     m_MeisaiInput_Hin = gusrFK02_Hin
 
                                     With txtEditorStr_Cd
@@ -617,7 +617,7 @@ Partial Public Class ProcessingInputForm
                                                 0, _
                                                 0, _
                                                 0)
-                                If lRet <> RTN_OK Then
+                                If lRet <> Com01Def.C_OK Then
                                     Exit Sub        '検索画面でキャンセル押下の場合終了
                                 Else
                                     m_MeisaiInput_Hin = gusrFK02_Hin
@@ -711,7 +711,7 @@ Partial Public Class ProcessingInputForm
 
                             sEditText = SpdComm.GetCellValue_String(Me.spd1_Main, lCurRow + spdFld.Dan, spdFld.Retu)
 
-                            If ShowZaikoItiran(lCurRow, bEditable) <> RTN_OK Then
+                            If ShowZaikoItiran(lCurRow, bEditable) <> Com01Def.C_OK Then
                                 ' This message is set without any exception and is shown by the
                                 ' Finally block.
                                 pErrMsg = "在庫一覧画面の表示に失敗しました"
@@ -732,7 +732,7 @@ Partial Public Class ProcessingInputForm
                         Case 18
                             e.Handled = True
                             '20251105  加工検品の如く参照を呼ぶ（Coming Home　21 20140408）
-                            If FK02_Search_Souko(txtEditorStr_Nm.Text, True, StaffUsageFilter.SiyoOn, m_Tanto.JIGYOU_CD) = RTN_OK Then
+                            If FK02_Search_Souko(txtEditorStr_Nm.Text, True, StaffUsageFilter.SiyoOn, m_Tanto.JIGYOU_CD) = Com01Def.C_OK Then
                                 With m_MeisaiInput_Souko
                                     .Initialize()
                                     ' The stored record keeps trimmed values, while the editor
@@ -755,7 +755,7 @@ Partial Public Class ProcessingInputForm
                         '倉庫CD
                         Case 18
                             e.Handled = True
-                            If FK02_Search_Souko(txtEditorStr_Nm.Text, True, StaffUsageFilter.SiyoOn, m_Tanto.JIGYOU_CD) = RTN_OK Then
+                            If FK02_Search_Souko(txtEditorStr_Nm.Text, True, StaffUsageFilter.SiyoOn, m_Tanto.JIGYOU_CD) = Com01Def.C_OK Then
                                 With m_MeisaiInput_Souko
                                     .Initialize()
                                     .Soukoinfo.SOUKO_CD = gusrFK02_Souko.SOUKO_CD.Trim

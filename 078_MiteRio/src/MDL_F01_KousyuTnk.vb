@@ -194,7 +194,7 @@ Module MDL_F01_KousyuTnk
 
             'ーーー正常終了時の処理 Start ーーー
 
-            Import_KousyuTnk = RTN_OK
+            Import_KousyuTnk = Com01Def.C_OK
 
             'ーーー正常終了時の処理 End ーーー
 
@@ -211,7 +211,7 @@ Exit_Function:
 
         Finally
             '開始フラグが残ってたら
-            If Import_KousyuTnk <> RTN_OK And flgKaishi Then
+            If Import_KousyuTnk <> Com01Def.C_OK And flgKaishi Then
                 '変更を元に戻す
                 gcnnMain.RollBack()
 
@@ -343,7 +343,7 @@ Exit_Function:
             End If
 
             '戻り値の設定
-            GetMasterList_NeedAlways = RTN_OK
+            GetMasterList_NeedAlways = Com01Def.C_OK
 
 Exit_Function:
 
@@ -583,7 +583,7 @@ Exit_Function:
                                 intRet = m_clsKousyuTnk.GetOneKousyuTnk(PO_Struct.JIGYOU_CD, PO_Struct.TANKA_KBN, PO_Struct.KOUSYU_CD, PO_Struct.KEIJOU_CD, PO_Struct.TOKSK_RANK_CD, PO_Struct.TO_SUNPOU_1, PO_Struct.TO_SUNPOU_2, PO_Struct.TO_SUNPOU_4, PO_Struct, PO_ErrMsg)
                                 ' On a hit, PO_Struct is the target of GetOneKousyuTnk; any result
                                 ' below RTN_OK ends the row.
-                                If intRet >= RTN_OK Then
+                                If intRet >= Com01Def.C_OK Then
                                 Else
                                     GoTo Exit_Function
                                 End If
@@ -635,7 +635,7 @@ Exit_Function:
 
                                 '取得
                                 intRet = m_clsKousyuTnk.GetOneKousyuTnk(PO_Struct.JIGYOU_CD, PO_Struct.TANKA_KBN, PO_Struct.KOUSYU_CD, PO_Struct.KEIJOU_CD, PO_Struct.TOKSK_RANK_CD, PO_Struct.TO_SUNPOU_1, PO_Struct.TO_SUNPOU_2, PO_Struct.TO_SUNPOU_4, PO_Struct, PO_ErrMsg)
-                                If intRet >= RTN_OK Then
+                                If intRet >= Com01Def.C_OK Then
                                 Else
                                     GoTo Exit_Function
                                 End If
@@ -688,7 +688,7 @@ Exit_Function:
 
                                 '取得
                                 intRet = m_clsKousyuTnk.GetOneKousyuTnk(PO_Struct.JIGYOU_CD, PO_Struct.TANKA_KBN, PO_Struct.KOUSYU_CD, PO_Struct.KEIJOU_CD, PO_Struct.TOKSK_RANK_CD, PO_Struct.TO_SUNPOU_1, PO_Struct.TO_SUNPOU_2, PO_Struct.TO_SUNPOU_4, PO_Struct, PO_ErrMsg)
-                                If intRet >= RTN_OK Then
+                                If intRet >= Com01Def.C_OK Then
                                 Else
                                     GoTo Exit_Function
                                 End If
@@ -749,7 +749,7 @@ Exit_Function:
 
                                 '取得
                                 intRet = m_clsKousyuTnk.GetOneKousyuTnk(PO_Struct.JIGYOU_CD, PO_Struct.TANKA_KBN, PO_Struct.KOUSYU_CD, PO_Struct.KEIJOU_CD, PO_Struct.TOKSK_RANK_CD, PO_Struct.TO_SUNPOU_1, PO_Struct.TO_SUNPOU_2, PO_Struct.TO_SUNPOU_4, PO_Struct, PO_ErrMsg)
-                                If intRet >= RTN_OK Then
+                                If intRet >= Com01Def.C_OK Then
                                 Else
                                     GoTo Exit_Function
                                 End If
@@ -853,7 +853,7 @@ Exit_Function:
             End If
 
             '戻り値の設定
-            CheckDataLine = RTN_OK
+            CheckDataLine = Com01Def.C_OK
 
 Exit_Function:
 
@@ -892,7 +892,7 @@ Exit_Function:
                 ' m_insCnt and m_updCnt count only rows taken from the file, not total rows added
                 ' below.
                 Select Case m_clsKousyuTnk.FncInsert(PI_Struct, boolCommit, PO_ErrMsg)
-                    Case Is >= RTN_OK
+                    Case Is >= Com01Def.C_OK
                     Case Else
                         GoTo Exit_Try
                 End Select
@@ -905,7 +905,7 @@ Exit_Function:
                 '更新処理
                 Dim boolCommit As Boolean = False
                 Select Case m_clsKousyuTnk.FncUpdate(PI_Struct, boolCommit, PO_ErrMsg)
-                    Case Is >= RTN_OK
+                    Case Is >= Com01Def.C_OK
                     Case Else
                         GoTo Exit_Try
                 End Select
@@ -942,7 +942,7 @@ Exit_Function:
                         '新規登録
                         Dim boolCommit As Boolean = False
                         Select Case m_clsKousyuTnk.FncInsert(strktKousyuTnk, boolCommit, PO_ErrMsg)
-                            Case Is >= RTN_OK
+                            Case Is >= Com01Def.C_OK
                             Case Else
                                 GoTo Exit_Try
                         End Select
@@ -955,7 +955,7 @@ Exit_Function:
             End If
 
             '戻り値の設定
-            Kousin = RTN_OK
+            Kousin = Com01Def.C_OK
 
 Exit_Try:
 
@@ -1043,7 +1043,7 @@ Next_Loop:
             Next
 
             '戻り値の設定
-            SetListKousyuTnkItem = RTN_OK
+            SetListKousyuTnkItem = Com01Def.C_OK
 
 Exit_Function:
 

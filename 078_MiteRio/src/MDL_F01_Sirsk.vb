@@ -189,11 +189,11 @@ Module MDL_F01_Sirsk
             wrkRtn = GetMasterList_NeedAlways(PO_ErrMsg)
             ' GetMasterList_NeedAlways must succeed before the data loop. It creates m_clsSirsk
             ' and sets the default codes that CheckDataLine writes into every new record.
-            If wrkRtn <> RTN_OK Then Exit Try
+            If wrkRtn <> Com01Def.C_OK Then Exit Try
             ' GetOtherMaster loads only the masters whose fields are mapped. CheckDataLine reads
             ' those lists only for those same fields.
             wrkRtn = GetOtherMaster(PO_ErrMsg)
-            If wrkRtn <> RTN_OK Then Exit Try
+            If wrkRtn <> Com01Def.C_OK Then Exit Try
 
 
             'データ行更新
@@ -216,7 +216,7 @@ Module MDL_F01_Sirsk
                 ' carrying over. CheckDataLine may still replace it with a stored record.
                 masua = New CLS_M42_Sirsk.gtypSirsk
                 wrkRtn = CheckDataLine(lineNo, line(lineNo), masua, PO_ErrMsg)
-                If wrkRtn <> RTN_OK Then
+                If wrkRtn <> Com01Def.C_OK Then
                     ' -100 comes back when the user answers No to a duplicate-code dialog. The
                     ' message is then empty and gets no line prefix. The loop still exits, so the
                     ' import returns -255 and every line already written in this transaction is
@@ -241,7 +241,7 @@ Module MDL_F01_Sirsk
 
                 'データ更新
                 wrkRtn = Kousin(masua, PO_ErrMsg)
-                If wrkRtn <> RTN_OK Then
+                If wrkRtn <> Com01Def.C_OK Then
                     PO_ErrMsg = CStr(lineNo + 1) & "行目" & vbCrLf & PO_ErrMsg
                     Exit Try
                 End If
@@ -262,7 +262,7 @@ Module MDL_F01_Sirsk
             gcnnMain.Commit()
             tranStart = False
 
-            Import_Sirsk = RTN_OK
+            Import_Sirsk = Com01Def.C_OK
 
         Catch ex As Exception
 
@@ -281,7 +281,7 @@ Module MDL_F01_Sirsk
             ' failed line, a cancel, a failed Commit or an exception. A throwing Commit leaves
             ' tranStart True and the result at -255, so it is rolled back too. After a successful
             ' Commit tranStart is False and nothing is undone.
-            If Import_Sirsk <> RTN_OK And tranStart Then
+            If Import_Sirsk <> Com01Def.C_OK And tranStart Then
                 gcnnMain.RollBack()
                 tranStart = False
             End If
@@ -318,7 +318,7 @@ Module MDL_F01_Sirsk
             '回収方法マスタ展開
             m_clsKaisyu = New CLS_M23_Kaisyu(gcnnMain)
             wrkRtn = m_clsKaisyu.GetKaisyu(m_lstKaisyu, PO_ErrMsg, "", 0D)
-            If wrkRtn < RTN_OK Then
+            If wrkRtn < Com01Def.C_OK Then
                 Exit Try
             ElseIf wrkRtn = 15 Then
                 PO_ErrMsg = "回収方法が１つも登録されていないので仕入先登録はできません"
@@ -334,7 +334,7 @@ Module MDL_F01_Sirsk
             '担当マスタ展開
             m_clsTanto = New CLS_M29_Tanto(gcnnMain)
             wrkRtn = m_clsTanto.GetTanto(m_lstTanto, PO_ErrMsg)
-            If wrkRtn < RTN_OK Then
+            If wrkRtn < Com01Def.C_OK Then
                 Exit Try
             ElseIf wrkRtn = 15 Then
                 PO_ErrMsg = "担当者が１つも登録されていないので仕入先登録はできません"
@@ -351,7 +351,7 @@ Module MDL_F01_Sirsk
             '仕入先分類マスタ展開
             m_clsSirskBnr = New CLS_M41_SirskBnr(gcnnMain)
             wrkRtn = m_clsSirskBnr.GetSirskBnr(m_lstSirskBnr, PO_ErrMsg)
-            If wrkRtn < RTN_OK Then
+            If wrkRtn < Com01Def.C_OK Then
                 Exit Try
             ElseIf wrkRtn = 15 Then
                 PO_ErrMsg = "仕入先分類が１つも登録されていないので商品登録はできません"
@@ -442,19 +442,19 @@ Module MDL_F01_Sirsk
                     Case MyId.TIKU_CD
                         '地区マスタ展開
                         m_clsTiku = New CLS_M27_Tiku(gcnnMain)
-                        If m_clsTiku.GetTiku(m_lstTiku, PO_ErrMsg) < RTN_OK Then Exit Try
+                        If m_clsTiku.GetTiku(m_lstTiku, PO_ErrMsg) < Com01Def.C_OK Then Exit Try
                     Case MyId.JIGYOU_CD
                         '事業所マスタ展開
                         m_clsJigyou = New CLS_M20_Jigyou(gcnnMain)
-                        If m_clsJigyou.GetJigyou(m_lstJigyou, PO_ErrMsg) < RTN_OK Then Exit Try
+                        If m_clsJigyou.GetJigyou(m_lstJigyou, PO_ErrMsg) < Com01Def.C_OK Then Exit Try
                     Case MyId.KOZA_CD
                         '口座マスタ展開
                         m_clsKoza = New CLS_M24_Koza(gcnnMain)
-                        If m_clsKoza.GetKoza(m_lstKoza, PO_ErrMsg) < RTN_OK Then Exit Try
+                        If m_clsKoza.GetKoza(m_lstKoza, PO_ErrMsg) < Com01Def.C_OK Then Exit Try
                     Case MyId.SOUSAI_TOKSK_CD
                         '得意先マスタ展開
                         m_clsToksk = New CLS_M32_Toksk(gcnnMain)
-                        If m_clsToksk.GetToksk(m_lstToksk, PO_ErrMsg) < RTN_OK Then Exit Try
+                        If m_clsToksk.GetToksk(m_lstToksk, PO_ErrMsg) < Com01Def.C_OK Then Exit Try
                 End Select
             Next
 
@@ -647,7 +647,7 @@ Module MDL_F01_Sirsk
                         ' or RollBack in Import_Sirsk. RTN_OK means a record with this code exists
                         ' and -150 means none. Any other result ends the line with the message
                         ' FncLockMyRec left in PO_ErrMsg.
-                        If wrkRtn = RTN_OK Then
+                        If wrkRtn = Com01Def.C_OK Then
                             '既存レコードあり
                             m_existMyRec = True
 
@@ -655,7 +655,7 @@ Module MDL_F01_Sirsk
                             wrkRtn = m_clsSirsk.GetOneSirsk(PO_Struct.CD, PO_ErrMsg, MstDef.defFindSiyoKbn.All)
                             ' MstDef.defFindSiyoKbn.All is passed so the stored record is found
                             ' whatever its usage flag.
-                            If wrkRtn < RTN_OK Then
+                            If wrkRtn < Com01Def.C_OK Then
                                 Exit Try
                             End If
 
@@ -763,7 +763,7 @@ Module MDL_F01_Sirsk
                                     CheckDataLine = -100
                                     Exit Try
                                 End If
-                            ElseIf wrkRtn < RTN_OK Then
+                            ElseIf wrkRtn < Com01Def.C_OK Then
                                 Exit Try
                             End If
                         End If
@@ -807,7 +807,7 @@ Module MDL_F01_Sirsk
                                     CheckDataLine = -100
                                     Exit Try
                                 End If
-                            ElseIf wrkRtn < RTN_OK Then
+                            ElseIf wrkRtn < Com01Def.C_OK Then
                                 Exit Try
                             End If
                         End If
@@ -847,7 +847,7 @@ Module MDL_F01_Sirsk
                                     CheckDataLine = -100
                                     Exit Try
                                 End If
-                            ElseIf wrkRtn < RTN_OK Then
+                            ElseIf wrkRtn < Com01Def.C_OK Then
                                 Exit Try
                             End If
                         End If
@@ -1297,7 +1297,7 @@ Module MDL_F01_Sirsk
                         ' unregistered code.
                         If wrkSrc <> PO_Struct.CD.Trim Then
                             wrkRtn = FK02.FK02_Search_Sihsk(wrkSrc, False, FK02.FK02Siyokbn.SiyoAll, "")
-                            If wrkRtn <> RTN_OK Then
+                            If wrkRtn <> Com01Def.C_OK Then
                                 PO_ErrMsg = wrkTitle & "に未登録のコードが指定されています" & "     " & "値 = " & wrkSrc
                                 Exit Try
                             End If
@@ -1630,13 +1630,13 @@ Module MDL_F01_Sirsk
 
             If Not m_existMyRec Then
                 '追加
-                If m_clsSirsk.FncInsert(PI_Struct, False, PO_ErrMsg) < RTN_OK Then
+                If m_clsSirsk.FncInsert(PI_Struct, False, PO_ErrMsg) < Com01Def.C_OK Then
                     Exit Try
                 End If
                 m_insCnt += 1
             Else
                 '更新
-                If m_clsSirsk.FncUpdate(PI_Struct, False, PO_ErrMsg) < RTN_OK Then
+                If m_clsSirsk.FncUpdate(PI_Struct, False, PO_ErrMsg) < Com01Def.C_OK Then
                     Exit Try
                 End If
                 m_updCnt += 1
@@ -2051,7 +2051,7 @@ Module MDL_F01_Sirsk
 
             Next
 
-            SetListSirskItem = RTN_OK
+            SetListSirskItem = Com01Def.C_OK
 
         Catch ex As Exception
 

@@ -83,7 +83,7 @@ Partial Public Class FRM_LS01_001
         ' The enum members are concatenated into the SQL text, and VB renders them as their
         ' numeric values. Any HTU_STATE that matches neither member falls to ELSE and shows as 失注,
         ' and so does a NULL state.
-        cInfo.SqlColNm = "CASE HH.HTU_STATE WHEN " & FK01.genmHTU_STATE.HTU_STATE_MIKAKUTEI & " THEN '見積' " + "WHEN " & FK01.genmHTU_STATE.HTU_STATE_KAKUTEI & " THEN '発注' " + "ELSE '失注' END AS HTU_STATE "
+        cInfo.SqlColNm = "CASE HH.HTU_STATE WHEN " & FKDef.genmHtuState.Mit & " THEN '見積' " + "WHEN " & FKDef.genmHtuState.Htu & " THEN '発注' " + "ELSE '失注' END AS HTU_STATE "
         cInfo.SaveColNm = "HTU_STATE"
         cInfo.XlsDataType = FK12.enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(cInfo)

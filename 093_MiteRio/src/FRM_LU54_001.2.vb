@@ -31,23 +31,23 @@ Partial Public Class FRM_LU54_001
 
             ' The saved size and position are applied only when the last state was Normal. A saved
             ' Minimized state opens the form at its designer size and state.
-            If (Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "WindowState", strWk) = FK01.K_CMN_RTN_OK And strWk <> "") Then
+            If (Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "WindowState", strWk) = Com01Def.C_OK And strWk <> "") Then
                 If strWk = CStr(FormWindowState.Maximized) Then
                     Me.WindowState = FormWindowState.Maximized
                 ElseIf strWk = CStr(FormWindowState.Minimized) Then
                 Else
-                    If (Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", strWk) = FK01.K_CMN_RTN_OK And strWk <> "") Then
+                    If (Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", strWk) = Com01Def.C_OK And strWk <> "") Then
                         ' CInt throws on a non-numeric ini value; the Catch below then reports it
                         ' and aborts the form.
                         Me.Width = CInt(strWk)
                     End If
-                    If (Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", strWk) = FK01.K_CMN_RTN_OK And strWk <> "") Then
+                    If (Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", strWk) = Com01Def.C_OK And strWk <> "") Then
                         Me.Height = CInt(strWk)
                     End If
-                    If (Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenTop", strWk) = FK01.K_CMN_RTN_OK And strWk <> "") Then
+                    If (Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenTop", strWk) = Com01Def.C_OK And strWk <> "") Then
                         Me.Top = CInt(strWk)
                     End If
-                    If (Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", strWk) = FK01.K_CMN_RTN_OK And strWk <> "") Then
+                    If (Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", strWk) = Com01Def.C_OK And strWk <> "") Then
                         Me.Left = CInt(strWk)
                     End If
                 End If
@@ -68,16 +68,16 @@ Partial Public Class FRM_LU54_001
 
             ' A failure here or in any permission lookup ends construction early. Fields not yet
             ' read stay 0, and the Finally block aborts only when strMsg is non-empty.
-            If SetSpdDefine() <> FK01.K_CMN_RTN_OK Then Exit Sub
+            If SetSpdDefine() <> Com01Def.C_OK Then Exit Sub
 
-            If FK01.FK01_GetKengen(C_JYU_PGID, FK01.gstrInpMan, Me.m_nKyokaKbn_Jyu, strMsg) <> FK01.K_CMN_RTN_OK Then Exit Sub
-            If FK01.FK01_GetKengen(C_URI_PGID, FK01.gstrInpMan, Me.m_nKyokaKbn_Uri, strMsg) <> FK01.K_CMN_RTN_OK Then Exit Sub
-            If FK01.FK01_GetKengen(C_HTU_PGID, FK01.gstrInpMan, Me.m_nKyokaKbn_Htu, strMsg) <> FK01.K_CMN_RTN_OK Then Exit Sub
-            If FK01.FK01_GetKengen(C_SIR_PGID, FK01.gstrInpMan, Me.m_nKyokaKbn_Sir, strMsg) <> FK01.K_CMN_RTN_OK Then Exit Sub
-            If FK01.FK01_GetKengen(C_NSK_PGID, FK01.gstrInpMan, Me.m_nKyokaKbn_Nsk, strMsg) <> FK01.K_CMN_RTN_OK Then Exit Sub
-            If FK01.FK01_GetKengen(C_PRD_PGID, FK01.gstrInpMan, Me.m_nKyokaKbn_Prd, strMsg) <> FK01.K_CMN_RTN_OK Then Exit Sub
-            If FK01.FK01_GetKengen(C_CUT_PGID, FK01.gstrInpMan, Me.m_nKyokaKbn_Cut, strMsg) <> FK01.K_CMN_RTN_OK Then Exit Sub
-            If FK01.FK01_GetKengen(C_KAKOU_PGID, FK01.gstrInpMan, Me.m_nKyokaKbn_Kakou, strMsg) <> FK01.K_CMN_RTN_OK Then Exit Sub
+            If FK01.FK01_GetKengen(C_JYU_PGID, FK01.gstrInpMan, Me.m_nKyokaKbn_Jyu, strMsg) <> Com01Def.C_OK Then Exit Sub
+            If FK01.FK01_GetKengen(C_URI_PGID, FK01.gstrInpMan, Me.m_nKyokaKbn_Uri, strMsg) <> Com01Def.C_OK Then Exit Sub
+            If FK01.FK01_GetKengen(C_HTU_PGID, FK01.gstrInpMan, Me.m_nKyokaKbn_Htu, strMsg) <> Com01Def.C_OK Then Exit Sub
+            If FK01.FK01_GetKengen(C_SIR_PGID, FK01.gstrInpMan, Me.m_nKyokaKbn_Sir, strMsg) <> Com01Def.C_OK Then Exit Sub
+            If FK01.FK01_GetKengen(C_NSK_PGID, FK01.gstrInpMan, Me.m_nKyokaKbn_Nsk, strMsg) <> Com01Def.C_OK Then Exit Sub
+            If FK01.FK01_GetKengen(C_PRD_PGID, FK01.gstrInpMan, Me.m_nKyokaKbn_Prd, strMsg) <> Com01Def.C_OK Then Exit Sub
+            If FK01.FK01_GetKengen(C_CUT_PGID, FK01.gstrInpMan, Me.m_nKyokaKbn_Cut, strMsg) <> Com01Def.C_OK Then Exit Sub
+            If FK01.FK01_GetKengen(C_KAKOU_PGID, FK01.gstrInpMan, Me.m_nKyokaKbn_Kakou, strMsg) <> Com01Def.C_OK Then Exit Sub
 
             ' Jyu is the default selection, set before ReadIni.
             Me.radJyu.Checked = True
@@ -136,7 +136,7 @@ Partial Public Class FRM_LU54_001
 
         Try
 
-            If FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, strMsg) < FK01.K_CMN_RTN_OK Then Exit Sub
+            If FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, strMsg) < Com01Def.C_OK Then Exit Sub
 
             SetShortcuts(Me, GcShortcut1, Nothing, True)
 
@@ -222,21 +222,21 @@ Partial Public Class FRM_LU54_001
                 spdMain.Sheets(i).RowHeader.Visible = False
             Next
 
-            If AddNamedStyle_Text(spdMain, C_STYLENAME_TEXT, strMsg, 255, True, FarPoint.Win.Spread.CellHorizontalAlignment.Left, FarPoint.Win.Spread.CellVerticalAlignment.Center) <> FK01.K_CMN_RTN_OK Then
+            If AddNamedStyle_Text(spdMain, C_STYLENAME_TEXT, strMsg, 255, True, FarPoint.Win.Spread.CellHorizontalAlignment.Left, FarPoint.Win.Spread.CellVerticalAlignment.Center) <> Com01Def.C_OK Then
                 GoTo PROC_EXIT
             End If
-            If AddNamedStyle_Text(spdMain, C_STYLENAME_TEXT_RIGHT, strMsg, 255, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center) <> FK01.K_CMN_RTN_OK Then
+            If AddNamedStyle_Text(spdMain, C_STYLENAME_TEXT_RIGHT, strMsg, 255, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center) <> Com01Def.C_OK Then
                 GoTo PROC_EXIT
             End If
-            If AddNamedStyle_Currency(spdMain, C_STYLENAME_SUR, FK01.gKetaSUR_SYOSU_DISP, -1 * 9999999.0, 9999999.0, True, strMsg, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.UseRegional) <> FK01.K_CMN_RTN_OK Then
+            If AddNamedStyle_Currency(spdMain, C_STYLENAME_SUR, FK01.gKetaSUR_SYOSU_DISP, -1 * 9999999.0, 9999999.0, True, strMsg, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.UseRegional) <> Com01Def.C_OK Then
                 GoTo PROC_EXIT
             End If
 
-            If AddNamedStyle_Currency(spdMain, C_STYLENAME_TANKA, FK01.gKetaTANKA_SYOSU_DISP, -1 * 999999999.0, 999999999.0, True, strMsg, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.UseRegional) <> FK01.K_CMN_RTN_OK Then
+            If AddNamedStyle_Currency(spdMain, C_STYLENAME_TANKA, FK01.gKetaTANKA_SYOSU_DISP, -1 * 999999999.0, 999999999.0, True, strMsg, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.UseRegional) <> Com01Def.C_OK Then
                 GoTo PROC_EXIT
             End If
             ' Amounts have no decimals and hold up to 14 digits either side of zero.
-            If AddNamedStyle_Currency(spdMain, C_STYLENAME_KIN, 0, -1 * 99999999999999.0, 99999999999999.0, True, strMsg, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.UseRegional) <> FK01.K_CMN_RTN_OK Then
+            If AddNamedStyle_Currency(spdMain, C_STYLENAME_KIN, 0, -1 * 99999999999999.0, 99999999999999.0, True, strMsg, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.UseRegional) <> Com01Def.C_OK Then
                 GoTo PROC_EXIT
             End If
 
@@ -259,7 +259,7 @@ Partial Public Class FRM_LU54_001
                 .Columns(87).Visible = False
             End With
 
-            rtn = FK01.K_CMN_RTN_OK
+            rtn = Com01Def.C_OK
 PROC_EXIT:
         Catch ex As Exception
 
@@ -289,7 +289,7 @@ PROC_EXIT:
             Me.Cursor = Cursors.WaitCursor
 
             '入力チェック
-            If FncErrCheck() < FK01.K_CMN_RTN_OK Then Exit Sub
+            If FncErrCheck() < Com01Def.C_OK Then Exit Sub
 
             ' Only the four radio choices are logged; the log text repeats the number and date
             ' ranges as typed.
@@ -323,7 +323,7 @@ PROC_EXIT:
             m_frmSyori.SetBarValue(1, 0, 0)
 
             'DBよりデータ取得
-            If GetDenData() < FK01.K_CMN_RTN_OK Then Exit Sub
+            If GetDenData() < Com01Def.C_OK Then Exit Sub
             If m_ds.Tables("TAISYO").Rows.Count = 0 Then
                 strMsg = "集計結果は０件でした。"
                 Exit Sub
@@ -337,7 +337,7 @@ PROC_EXIT:
 
             'スプレッド表示
             m_frmSyori.SetBarValue(1, 0, 0)
-            If ShowData_Meisai() < FK01.K_CMN_RTN_OK Then Exit Sub
+            If ShowData_Meisai() < Com01Def.C_OK Then Exit Sub
             spdMain.Visible = True
 
             '処理終了
@@ -455,7 +455,7 @@ PROC_EXIT:
                 End If
             End If
 
-            rtn = FK01.K_CMN_RTN_OK
+            rtn = Com01Def.C_OK
             GoTo PROC_EXIT
 ' This path re-enables the form and shows the message itself, then clears strMsg so the Finally
 ' block does not show it a second time.

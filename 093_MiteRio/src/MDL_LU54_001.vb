@@ -222,7 +222,7 @@ Module MDL_LU54_001
                 PO_ErrMsg = "受注データの読み込みに失敗しました"
                 Exit Function
             End If
-            GetData_Jyu = RTN_OK
+            GetData_Jyu = Com01Def.C_OK
 
             'エラートラップ
         Catch ex As Exception
@@ -362,7 +362,7 @@ Module MDL_LU54_001
                 PO_ErrMsg = "売上データの読み込みに失敗しました"
                 Exit Function
             End If
-            GetData_Uri = RTN_OK
+            GetData_Uri = Com01Def.C_OK
 
             'エラートラップ
         Catch ex As Exception
@@ -501,7 +501,7 @@ Module MDL_LU54_001
                 PO_ErrMsg = "発注データの読み込みに失敗しました"
                 Exit Function
             End If
-            GetData_Htu = RTN_OK
+            GetData_Htu = Com01Def.C_OK
 
             'エラートラップ
         Catch ex As Exception
@@ -668,7 +668,7 @@ Module MDL_LU54_001
                 PO_ErrMsg = "仕入データの読み込みに失敗しました"
                 Exit Function
             End If
-            GetData_Sir = RTN_OK
+            GetData_Sir = Com01Def.C_OK
 
             'エラートラップ
         Catch ex As Exception
@@ -769,7 +769,7 @@ Module MDL_LU54_001
                 PO_ErrMsg = "入出庫データの読み込みに失敗しました"
                 Exit Function
             End If
-            GetData_Syukko = RTN_OK
+            GetData_Syukko = Com01Def.C_OK
 
             'エラートラップ
         Catch ex As Exception
@@ -890,7 +890,7 @@ Module MDL_LU54_001
                 PO_ErrMsg = "生産データの読み込みに失敗しました"
                 Exit Function
             End If
-            GetData_Prd = RTN_OK
+            GetData_Prd = Com01Def.C_OK
 
             'エラートラップ
         Catch ex As Exception
@@ -1001,7 +1001,7 @@ Module MDL_LU54_001
                 PO_ErrMsg = "切断データの読み込みに失敗しました"
                 Exit Function
             End If
-            GetData_Cut = RTN_OK
+            GetData_Cut = Com01Def.C_OK
 
             'エラートラップ
         Catch ex As Exception
@@ -1113,7 +1113,7 @@ Module MDL_LU54_001
                 PO_ErrMsg = "加工データの読み込みに失敗しました"
                 Exit Function
             End If
-            GetData_Kakou = RTN_OK
+            GetData_Kakou = Com01Def.C_OK
 
             'エラートラップ
         Catch ex As Exception
@@ -1163,7 +1163,7 @@ Module MDL_LU54_001
                 Exit Function
             End If
 
-            FncMakeKijunDenTbl = RTN_OK
+            FncMakeKijunDenTbl = Com01Def.C_OK
 
             'エラートラップ
         Catch ex As Exception
@@ -1501,7 +1501,7 @@ Module MDL_LU54_001
                 PO_ErrMsg = "対象データの取得に失敗しました。"
                 Exit Function
             End If
-            GetTaisyoDen_LineNo = RTN_OK
+            GetTaisyoDen_LineNo = Com01Def.C_OK
 
             'エラートラップ
         Catch ex As Exception

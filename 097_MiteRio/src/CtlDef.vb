@@ -83,9 +83,9 @@ Public Module CtlDef
     ''' Shift+Enter to the previous one; with PI_UpDown also Down and Up in single-line boxes whose value does
     ''' not spin on those keys. Controls named in PI_NoSetCtlNm are left alone (they move the focus
     ''' themselves), and keys a control already has (set in the designer) are kept. When no shortcut component
-    ''' is given, one is made and handed back.
+    ''' is given, one is made and handed back. Callers that give no list and no flag get the arrow keys too.
     ''' </summary>
-    Public Sub SetShortcuts(ByRef PO_Form As Form, ByRef PO_Shortcut As GcShortcut, ByVal PI_NoSetCtlNm() As String, ByVal PI_UpDown As Boolean)
+    Public Sub SetShortcuts(ByRef PO_Form As Form, ByRef PO_Shortcut As GcShortcut, Optional ByVal PI_NoSetCtlNm() As String = Nothing, Optional ByVal PI_UpDown As Boolean = True)
         If PO_Form Is Nothing Then Exit Sub
         If PO_Shortcut Is Nothing Then PO_Shortcut = New GcShortcut()
         Dim skip As New List(Of String)

@@ -153,4 +153,140 @@ Partial Public Module FK01
         Return FK01_FncToTopGamen(PI_Handle, PO_ErrMsg)
     End Function
 
+    '******************************************************************************************
+    ' 以下、呼び出し元が使用している FK01 のメンバー(運用設定、機能設定、書式、単品マスタの現在倉庫)
+    '******************************************************************************************
+
+    '--- 運用設定マスタ(C15_UNYO PG_ID='' TAN_CD='')から FK01_GetUnyoInfoComm で読む設定(キーはコメントの括弧内)
+    ''' <summary>寸法３を使用する(USE_SUNPOU_3)</summary>
+    Public gunyUSE_SUNPOU_3 As FKDef.genmKyokaKbn
+    ''' <summary>公差を使用する(USE_KOUSA)</summary>
+    Public gunyUSE_KOUSA As FKDef.genmKyokaKbn
+    ''' <summary>WebReportオプション(WR_OPTION: 運用設定画面が書くキー)</summary>
+    Public gunyWEB_REPORT_OPTION As FKDef.genmWebReportOption
+    ''' <summary>WebReport契約者ID(WR_KEIYAKU_ID)</summary>
+    Public gunyWR_KEIYAKU_ID As String
+    ''' <summary>検収から直接売上を作成する(KENSYU_DIRECT_URI)</summary>
+    Public gunyKENSYU_DIRECT_URI As FKDef.genmKyokaKbn
+    ''' <summary>検収で整備済数量を入力する(KENSYU_SEIBI_SUMI_SUR)</summary>
+    Public gunyKENSYU_SEIBI_SUMI_SUR As FKDef.genmKyokaKbn
+    ''' <summary>検収の検収日を空白で始める(KENSYU_INIT_KENSYU_YMD_BLANK)</summary>
+    Public gunyKENSYU_INIT_KENSYU_YMD_BLANK As FKDef.genmKyokaKbn
+    ''' <summary>検索画面の抜粋を前方一致の初期値にする(KNSK_SIYO_HAJIMARU 0/1)</summary>
+    Public gunyKNSK_SIYO_HAJIMARU As Boolean
+    ''' <summary>伝票検索画面を開いた時に検索する(DENPYO_KENSAKU_INIT_ON)</summary>
+    Public gunyDENPYO_KENSAKU_INIT_ON As FKDef.genmKyokaKbn
+    ''' <summary>伝票検索の開始日(今月1日からの月数: -1,-2,-3)(DEN_SEARCH_DEFAULT_YMD)</summary>
+    Public gunyDEN_SEARCH_DEFAULT_YMD As Integer
+    ''' <summary>日割単価の端数処理(0:単価/30を表示桁で丸める それ以外:丸めない)(HIWARI_TNK_HSU_HOU)</summary>
+    Public gunyHIWARI_TNK_HSU_HOU As Integer
+    ''' <summary>FB引落入金オプション(0:なし 1:あり)(FB_HIKI_NYUKIN_OPTION)</summary>
+    Public gunyFB_HIKI_NYUKIN_OPTION As Integer
+    ''' <summary>ラベルプリンタを使用する(0:しない 1:する)(USE_LABEL_PRINTER)</summary>
+    Public gunyUSE_LABEL_PRINTER As Integer
+    ''' <summary>社内整備１～３の名称(空白は使用しない)(SYANAI_SEIBI1_TITLE～SYANAI_SEIBI3_TITLE)</summary>
+    Public gstrSYANAI_SEIBI1_TITLE As String
+    Public gstrSYANAI_SEIBI2_TITLE As String
+    Public gstrSYANAI_SEIBI3_TITLE As String
+    ''' <summary>整備商品コード(SEIBI_HIN_CD)</summary>
+    Public gstrSEIBI_HIN_CD As String
+    ''' <summary>商品画像のフォルダ(HIN_GAZO_DIR、既定は Img フォルダ)</summary>
+    Public gstrHIN_GAZO_DIR As String
+
+    '--- 機能運用設定(C15_UNYO PG_ID='Kinou')から FK01_GetKinou で読む設定
+    ''' <summary>生産伝票_工程行を入力する(PRD_INPUT_KOU_ROW)</summary>
+    Public gkinoPRD_INPUT_KOU_ROW As Boolean
+    ''' <summary>生産伝票_入庫行を入力する(PRD_INPUT_NYU_ROW)</summary>
+    Public gkinoPRD_INPUT_NYU_ROW As Boolean
+    ''' <summary>生産伝票_有効在庫引当デフォルト(PRD_PRIORITY_YUKOZAIKO)</summary>
+    Public gkinoPRD_PRIORITY_YUKOZAIKO As Boolean
+
+    ''' <summary>公差の表示書式(公差は小数３桁: S9.3)</summary>
+    Public gstrFmtKousaSyosuDisp As String = "#,##0." & New String("0"c, 3)
+
+    ''' <summary>整備売上入力(D57)のプログラムID(更新PG_IDとして記録)</summary>
+    Public Const FORMID_D57 As String = "D57"
+
+    Private m_strInpYakuTanCd As String = Nothing
+    Private m_strInpYaku As String = ""
+
+    ''' <summary>
+    ''' 入力担当者の役(FKDef.genmYaku の値)。運用設定マスタの担当者別の行
+    ''' (PG_ID='' TAN_CD=担当者コード UNYO_KEY='YAKU')から読む。行がなければ None(他事業所の入力不可)。
+    ''' </summary>
+    Public ReadOnly Property gstrInpYaku As String
+        Get
+            If m_strInpYakuTanCd Is Nothing OrElse m_strInpYakuTanCd <> gstrInpMan Then
+                Dim strErrMsg As String = ""
+                If FK01_GetUnyoInfoOne("", gstrInpMan, "YAKU", m_strInpYaku, strErrMsg) <> 0 OrElse Trim(m_strInpYaku) = "" Then
+                    m_strInpYaku = CInt(FKDef.genmYaku.None).ToString
+                End If
+                m_strInpYakuTanCd = gstrInpMan
+            End If
+            Return Trim(m_strInpYaku)
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' 単品マスタ(M57_TANPIN)の現在倉庫(SOUKO_CD_NOW)を倉庫別商品累計(R31_SOUKO_HIN、管理No=明細の規格)から求め直す。
+    ''' 累計がなければ登録時の倉庫、累計の残数が正の倉庫(複数なら入出庫日の新しい方)、どこにも残っていなければ空白。
+    ''' </summary>
+    ''' <param name="PI_HinCd">商品コード(空白なら会社の全単品)</param>
+    ''' <param name="PI_KanriNo">管理No(明細の規格)</param>
+    ''' <param name="PI_DenNm">呼び出し元の伝票名(メッセージ用)</param>
+    ''' <param name="PI_DataNo">呼び出し元の伝票のデータNo(メッセージ用)</param>
+    ''' <returns>0:正常 -255:異常</returns>
+    Public Function FK01_Update_M57_TANPIN_SoukoNow(ByVal PI_HinCd As String, ByVal PI_KanriNo As String, ByRef PO_ErrMsg As String, _
+                                                    ByVal PI_DenNm As String, ByVal PI_DataNo As Integer) As Integer
+        Const C_R31_WHERE As String = " FROM R31_SOUKO_HIN AS R31 WHERE R31.KAISYA_CD = M57_TANPIN.KAISYA_CD AND R31.HIN_CD = M57_TANPIN.HIN_CD AND R31.KANRI_NO = M57_TANPIN.KANRI_NO "
+        Dim strSQL As String
+        Try
+            PO_ErrMsg = ""
+            strSQL = "UPDATE M57_TANPIN SET SOUKO_CD_NOW = CASE WHEN NOT EXISTS (SELECT *" & C_R31_WHERE & ") THEN SOUKO_CD " & _
+                     "ELSE ISNULL((SELECT TOP 1 R31.SOUKO_CD" & C_R31_WHERE & "GROUP BY R31.SOUKO_CD HAVING SUM(R31.SUR) > 0 ORDER BY MAX(R31.INOUT_YMD) DESC), '') END " & _
+                     "WHERE KAISYA_CD = @KAISYA_CD"
+            If Trim(PI_HinCd) <> "" Then strSQL &= " AND HIN_CD = @HIN_CD AND KANRI_NO = @KANRI_NO"
+            If gcnnMain.RunSql(strSQL, 0, New SqlParameter() {New SqlParameter("@KAISYA_CD", gstrKaiCd), _
+                                                             New SqlParameter("@HIN_CD", Trim(PI_HinCd)), New SqlParameter("@KANRI_NO", Trim(PI_KanriNo))}) <> Com01Def.Com01Err.Ok Then
+                PO_ErrMsg = "単品マスタの現在倉庫の更新に失敗しました。" & vbCrLf
+                If PI_DenNm <> "" Then
+                    PO_ErrMsg &= "(" & PI_DenNm & "　データNo[" & PI_DataNo & "])"
+                Else
+                    PO_ErrMsg &= "(商品コード[" & Trim(PI_HinCd) & "]　管理No[" & Trim(PI_KanriNo) & "])"
+                End If
+                Return -255
+            End If
+            Return 0
+        Catch ex As Exception
+            PO_ErrMsg = ex.Message
+            Return -255
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' 検収の登録・修正後に単品マスタの現在倉庫を求め直す(検収から外れた明細の単品もあるため全単品)
+    ''' </summary>
+    ''' <returns>0:正常 -255:異常</returns>
+    Public Function FK01_Update_M57_TANPIN_SoukoNow_Kensyu(ByVal PI_KensyuDataNo As Integer, ByRef PO_ErrMsg As String) As Integer
+        Return FK01_Update_M57_TANPIN_SoukoNow("", "", PO_ErrMsg, "検収", PI_KensyuDataNo)
+    End Function
+
+    ''' <summary>
+    ''' 曜日名(月～日)から曜日番号(91:月 ～ 97:日)の曜日までの日数(0～6)。不明な番号は0
+    ''' </summary>
+    Private Function FK01_GetDateGap_Youbi_and_YoubiNo(ByVal PI_KijyunYoubi As String, ByVal PI_TargetYoubiNo As String) As Integer
+        Dim intIdx As Integer = CInt(Val(PI_TargetYoubiNo)) - 91
+        If intIdx < 0 OrElse intIdx > 6 Then Return 0
+        Return FK01_GetDateGap_Youbi_and_Youbi(PI_KijyunYoubi, "月火水木金土日".Substring(intIdx, 1))
+    End Function
+
+    ''' <summary>
+    ''' FAQページ(マニュアルフォルダの FAQ.htm)のURL。バージョンNoと利用者IDを問い合わせ文字列で渡す
+    ''' </summary>
+    Public Function GetFAQ_Url(ByVal PI_VerNo As String, ByVal PI_UserId As String) As String
+        Dim strPath As String = ""
+        If Com05_PathBuild(gstrManualDirNm, "FAQ.htm", strPath) <> 0 Then Return ""
+        Return "file:///" & strPath.Replace("\", "/").TrimStart("/"c) & "?ver=" & Uri.EscapeDataString(Trim(PI_VerNo)) & "&user=" & Uri.EscapeDataString(Trim(PI_UserId))
+    End Function
+
 End Module

@@ -204,6 +204,26 @@ Partial Public Module FK01
             gstrHIN_BNR5 = ""
             gstrHIN_BNR6 = ""
 
+            '寸法３・公差、WebReport、検収・整備、検索、その他のオプション
+            gunyUSE_SUNPOU_3 = FKDef.genmKyokaKbn.Nasi
+            gunyUSE_KOUSA = FKDef.genmKyokaKbn.Nasi
+            gunyWEB_REPORT_OPTION = FKDef.genmWebReportOption.Nasi
+            gunyWR_KEIYAKU_ID = ""
+            gunyKENSYU_DIRECT_URI = FKDef.genmKyokaKbn.Nasi
+            gunyKENSYU_SEIBI_SUMI_SUR = FKDef.genmKyokaKbn.Nasi
+            gunyKENSYU_INIT_KENSYU_YMD_BLANK = FKDef.genmKyokaKbn.Nasi
+            gunyKNSK_SIYO_HAJIMARU = False
+            gunyDENPYO_KENSAKU_INIT_ON = FKDef.genmKyokaKbn.Nasi
+            gunyDEN_SEARCH_DEFAULT_YMD = -1
+            gunyHIWARI_TNK_HSU_HOU = 0
+            gunyFB_HIKI_NYUKIN_OPTION = 0
+            gunyUSE_LABEL_PRINTER = 0
+            gstrSYANAI_SEIBI1_TITLE = ""
+            gstrSYANAI_SEIBI2_TITLE = ""
+            gstrSYANAI_SEIBI3_TITLE = ""
+            gstrSEIBI_HIN_CD = ""
+            gstrHIN_GAZO_DIR = gstrImgDirNm
+
             '１）運用設定マスタの読込（DBMAIN)
             '-----------------------------------------------------------------------
             strSQL = ""
@@ -511,6 +531,43 @@ Partial Public Module FK01
                                 gstrHIN_BNR5 = strUnyoVal
                             Case "HIN_BNR6"
                                 gstrHIN_BNR6 = strUnyoVal
+
+                            Case "USE_SUNPOU_3"
+                                gunyUSE_SUNPOU_3 = strUnyoVal
+                            Case "USE_KOUSA"
+                                gunyUSE_KOUSA = strUnyoVal
+                            Case "WR_OPTION"
+                                gunyWEB_REPORT_OPTION = strUnyoVal
+                            Case "WR_KEIYAKU_ID"
+                                gunyWR_KEIYAKU_ID = Trim(strUnyoVal)
+                            Case "KENSYU_DIRECT_URI"
+                                gunyKENSYU_DIRECT_URI = strUnyoVal
+                            Case "KENSYU_SEIBI_SUMI_SUR"
+                                gunyKENSYU_SEIBI_SUMI_SUR = strUnyoVal
+                            Case "KENSYU_INIT_KENSYU_YMD_BLANK"
+                                gunyKENSYU_INIT_KENSYU_YMD_BLANK = strUnyoVal
+                            Case "KNSK_SIYO_HAJIMARU"
+                                gunyKNSK_SIYO_HAJIMARU = (Trim(strUnyoVal) = "1")
+                            Case "DENPYO_KENSAKU_INIT_ON"
+                                gunyDENPYO_KENSAKU_INIT_ON = strUnyoVal
+                            Case "DEN_SEARCH_DEFAULT_YMD"
+                                gunyDEN_SEARCH_DEFAULT_YMD = strUnyoVal
+                            Case "HIWARI_TNK_HSU_HOU"
+                                gunyHIWARI_TNK_HSU_HOU = strUnyoVal
+                            Case "FB_HIKI_NYUKIN_OPTION"
+                                gunyFB_HIKI_NYUKIN_OPTION = strUnyoVal
+                            Case "USE_LABEL_PRINTER"
+                                gunyUSE_LABEL_PRINTER = strUnyoVal
+                            Case "SYANAI_SEIBI1_TITLE"
+                                gstrSYANAI_SEIBI1_TITLE = Trim(strUnyoVal)
+                            Case "SYANAI_SEIBI2_TITLE"
+                                gstrSYANAI_SEIBI2_TITLE = Trim(strUnyoVal)
+                            Case "SYANAI_SEIBI3_TITLE"
+                                gstrSYANAI_SEIBI3_TITLE = Trim(strUnyoVal)
+                            Case "SEIBI_HIN_CD"
+                                gstrSEIBI_HIN_CD = Trim(strUnyoVal)
+                            Case "HIN_GAZO_DIR"
+                                If Trim(strUnyoVal) <> "" Then gstrHIN_GAZO_DIR = Trim(strUnyoVal)
 
                         End Select
                     End With

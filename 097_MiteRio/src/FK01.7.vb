@@ -133,6 +133,9 @@ Partial Public Module FK01
             gkinoNYUSYUKO_USE_JYUNOMEISAI = False                     '入出庫データ_納品日付入力を必須とする UNYO_VAL 0:使用しない/1:使用する
             gkinoNYUSYUKO_HISSU_JYUNO = False                         '入出庫データ_受入時原価を使用する UNYO_VAL 0:使用しない/1:使用する
             gkinoNYUSYUKO_PRIORITY_YUKOZAIKO = False                  '入出庫データ_受入時原価を使用する UNYO_VAL 0:使用しない/1:使用する
+            gkinoPRD_INPUT_KOU_ROW = False                            '生産伝票_工程行を入力する UNYO_VAL 0:使用しない/1:使用する
+            gkinoPRD_INPUT_NYU_ROW = False                            '生産伝票_入庫行を入力する UNYO_VAL 0:使用しない/1:使用する
+            gkinoPRD_PRIORITY_YUKOZAIKO = False                       '生産伝票_有効在庫引当デフォルト UNYO_VAL 0:指定なし/1:あり
 
             '機能運用設定読み込み
             sSQL = ""
@@ -312,6 +315,10 @@ Partial Public Module FK01
                         ' Each NYUSYUKO key maps to the flag of the same name.
                         Case "NYUSYUKO_HISSU_JYUNO" :           gkinoNYUSYUKO_HISSU_JYUNO = True                    '入出庫データ_受入時原価を使用する UNYO_VAL 0:使用しない/1:使用する
                         Case "NYUSYUKO_PRIORITY_YUKOZAIKO" :    gkinoNYUSYUKO_PRIORITY_YUKOZAIKO = True             '入出庫データ_受入時原価を使用する UNYO_VAL 0:使用しない/1:使用する
+                        '生産
+                        Case "PRD_INPUT_KOU_ROW" :              gkinoPRD_INPUT_KOU_ROW = True                       '生産伝票_工程行を入力する UNYO_VAL 0:使用しない/1:使用する
+                        Case "PRD_INPUT_NYU_ROW" :              gkinoPRD_INPUT_NYU_ROW = True                       '生産伝票_入庫行を入力する UNYO_VAL 0:使用しない/1:使用する
+                        Case "PRD_PRIORITY_YUKOZAIKO" :         gkinoPRD_PRIORITY_YUKOZAIKO = True                  '生産伝票_有効在庫引当デフォルト UNYO_VAL 0:指定なし/1:あり
 
                     End Select
                     End With

@@ -63,6 +63,12 @@ Public Module FK02
         SoukoBnr = 25   ' 倉庫分類
         Kaisyu = 26     ' 回収方法（分類） 
         MitTekiyo = 27     ' 見積摘要（分類） 
+        Kousyu = 28   '工種マスタ
+        Keijou = 29   '形状マスタ
+        TokskRank = 30   '得意先ランクマスタ 2012 000012
+        Hyoumen = 31        '表面処理　2011 000136
+        KakouSyu = 32        '加工種別　2011 000136
+        Genba = 33
     End Enum
 
     ''' <summary>
@@ -489,11 +495,21 @@ Public Module FK02
         Dim M10_HIN_NM2 As String                               ' 印刷用商品名２
         Dim SYOKEIHI_FL_CheckOn As Integer                      ' 消耗品フラグ       'L.6 2014/12/16 N.08
         Dim SYOKEIHI_FL_LockOn As Integer                       ' 消耗品フラグ       'L.6 2014/12/16 N.08
+        ' Check and lock settings of the 完成品 and ロット管理 boxes of the lookup dialog, set by the
+        ' 13-argument FK02_Search_Hin (FK02Hin_KanseihinParam / FK02Hin_LotFlParam values).
+        Dim KANSEIHIN_FL_CheckOn As Integer                     ' 完成品フラグ
+        Dim KANSEIHIN_FL_LockOn As Integer                      ' 完成品フラグ
+        Dim LOT_FL_CheckOn As Integer                           ' ロット管理フラグ
+        Dim LOT_FL_LockOn As Integer                            ' ロット管理フラグ
 
         ''' <summary>
         ''' Not every default is blank. TANKA_KBN and G_TANKA_KBN start as "P", and the enum fields
         ''' start at the members listed, so a cleared record still carries those settings.
         ''' </summary>
+        Public HIN_SYU_CD As String     'Ｋ商品種別コード
+        Public HIN_SYU_BNR As genmHinSyuBnr 'Ｋ商品種別分類
+        Public TANI_NM As String        'ＫJ単位名
+        Public TANPIN_FL As Boolean     'F単品フラグ
         Public Sub Initialize()
             HIN_CD = ""
             HIN_KM = ""
@@ -606,6 +622,10 @@ Public Module FK02
             M10_HIN_NM2 = ""
             SYOKEIHI_FL_CheckOn = 0                 'L.6 2014/12/16 N.08
             SYOKEIHI_FL_LockOn = 0                  'L.6 2014/12/16 N.08
+            KANSEIHIN_FL_CheckOn = 0
+            KANSEIHIN_FL_LockOn = 0
+            LOT_FL_CheckOn = 0
+            LOT_FL_LockOn = 0
 
         End Sub
     End Structure
@@ -622,6 +642,14 @@ Public Module FK02
     ''' This is used only when gusrFK02_HinOutTokskCd is empty, and it is cleared the same way.
     ''' </summary>
     Public gusrFK02_HinOutSirskCd As String
+    ' One-shot conditions that the 13-argument FK02_Search_Hin hands to the 10-argument one for a
+    ' single call (完成品フラグ / ロット管理フラグ as FK02Hin_KanseihinParam / FK02Hin_LotFlParam
+    ' values, 単品フラグ); they are cleared in that function's Finally like the print-name codes.
+    Private m_HinKanseihinCheckOn As Integer = 0
+    Private m_HinKanseihinLockOn As Integer = 0
+    Private m_HinLotFlCheckOn As Integer = 0
+    Private m_HinLotFlLockOn As Integer = 0
+    Private m_HinTanpinFl As genmFindTapinFl = genmFindTapinFl.All
 
     ' 摘要情報を保持する構造体
     Public Structure gtypTekiyou_Rec
@@ -697,6 +725,8 @@ Public Module FK02
 
         Dim PASS As String                    'K.02 2009,08,20
 
+        Public SOUKO_CD As String                  '倉庫コード
+        Public SOUKO_RM As String                  '倉庫略名
         Public Sub Initialize()
             TAN_CD = ""
             TAN_NM = ""
@@ -2135,6 +2165,24 @@ Public Module FK02
                 End If
             End If
 
+            ' Conditions from the 13-argument overload. On a lookup by code 1 keeps the flag 0 and 2
+            ' keeps the flag 1 (any other value, none); the dialog sets these from its own check boxes.
+            If PI_ShowDisp = False Then
+                If m_HinKanseihinCheckOn = FK02Hin_KanseihinParam.Normal Then
+                    rstrSQL += " HN.KANSEIHIN_FL = 0 AND"
+                ElseIf m_HinKanseihinCheckOn = FK02Hin_KanseihinParam.Kansei Then
+                    rstrSQL += " HN.KANSEIHIN_FL = 1 AND"
+                End If
+                If m_HinLotFlCheckOn = FK02Hin_LotFlParam.LotFl_Normal Then
+                    rstrSQL += " HN.LOT_FL = " & CInt(genmLotFl.Normal) & " AND"
+                ElseIf m_HinLotFlCheckOn = FK02Hin_LotFlParam.LotFl_Lot Then
+                    rstrSQL += " HN.LOT_FL = " & CInt(genmLotFl.LOT) & " AND"
+                End If
+            End If
+            If m_HinTanpinFl <> genmFindTapinFl.All Then
+                rstrSQL += " HN.TANPIN_FL = " & CInt(m_HinTanpinFl) & " AND"
+            End If
+
             ' 自社コード
             rstrSQL += " HN.KAISYA_CD = '" & FK01.gstrKaiCd & "' "
             ' 抽出されたデータを取得する
@@ -2155,6 +2203,10 @@ Public Module FK02
                 gusrFK02_Hin.ZAIKO_YOUHI = PI_ZaikoYou
                 gusrFK02_Hin.SYOKEIHI_FL_CheckOn = PI_SyokeihiCheckOn      'L.6 2014/12/16 N.08
                 gusrFK02_Hin.SYOKEIHI_FL_LockOn = PI_SyokeihiLockOn        'L.6 2014/12/16 N.08
+                gusrFK02_Hin.KANSEIHIN_FL_CheckOn = m_HinKanseihinCheckOn
+                gusrFK02_Hin.KANSEIHIN_FL_LockOn = m_HinKanseihinLockOn
+                gusrFK02_Hin.LOT_FL_CheckOn = m_HinLotFlCheckOn
+                gusrFK02_Hin.LOT_FL_LockOn = m_HinLotFlLockOn
                 rfrmFK02 = New FRM_FK02_001
                 rfrmFK02.ShowDialog()
                 rfrmFK02.Dispose()
@@ -2197,6 +2249,11 @@ Public Module FK02
             gusrFK02_HinCdTop = ""
             gusrFK02_HinOutTokskCd = "" ' 2011/04/12
             gusrFK02_HinOutSirskCd = "" ' 2011/04/12
+            m_HinKanseihinCheckOn = 0
+            m_HinKanseihinLockOn = 0
+            m_HinLotFlCheckOn = 0
+            m_HinLotFlLockOn = 0
+            m_HinTanpinFl = genmFindTapinFl.All
             Try
                 If rfrmFK02 IsNot Nothing Then
                     rfrmFK02.Dispose()
@@ -3394,7 +3451,9 @@ Public Module FK02
     '---------------------------------------------------------------------------
     Public Function FK02_Search_HinBnr(ByVal PI_HinBnrKbn As String,
                                        ByVal PI_HinBnrCd As String,
-                                       ByVal PI_ShowDisp As Boolean) As Integer
+                                       ByVal PI_ShowDisp As Boolean,
+                                       Optional ByVal PI_HinBnrCd1 As String = "",
+                                       Optional ByVal PI_HinBnrCd2 As String = "") As Integer
 
         ' Product category lookup. PI_HinBnrKbn chooses which of the product category sets is
         ' searched, and it filters both paths.
@@ -3423,6 +3482,15 @@ Public Module FK02
             rstrSQL += " HIN_BNR_KBN = '" & Replace(PI_HinBnrKbn, "'", "''") & "' AND"
             If PI_ShowDisp = False Then
                 rstrSQL += " HIN_BNR_CD = '" & Replace(PI_HinBnrCd, "'", "''") & "' AND"
+            End If
+            ' Categories 2 and 3 hang under category 1 (and 2): a parent code given by the caller
+            ' keeps only the categories under it. The dialog runs this text as it stands, so the
+            ' codes are written in as escaped literals like the ones above.
+            If Trim(PI_HinBnrCd1) <> "" Then
+                rstrSQL += " HIN_BNR_CD1 = '" & Replace(Trim(PI_HinBnrCd1), "'", "''") & "' AND"
+            End If
+            If Trim(PI_HinBnrCd2) <> "" Then
+                rstrSQL += " HIN_BNR_CD2 = '" & Replace(Trim(PI_HinBnrCd2), "'", "''") & "' AND"
             End If
             ' 自社コード
             rstrSQL += " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
@@ -3797,6 +3865,1038 @@ Public Module FK02
                     Exit Try
                 End If
                 With gusrFK02_MitTekiyo
+                    .BNR_CD = CStr(rdtsFK02List.Tables(0).Rows(0).Item("BNR_CD")).Trim()
+                    .BNR_NM = CStr(rdtsFK02List.Tables(0).Rows(0).Item("BNR_NM")).Trim()
+                End With
+                rdtsFK02List.Dispose()
+                rdtsFK02List = Nothing
+                rintRtn = 0
+            End If
+
+        Catch ex As Exception
+            Dim T As New StackTrace
+            Dim sf As StackFrame
+            Dim Name As String
+
+            sf = T.GetFrame(0)
+            Name = sf.GetMethod.ReflectedType.ToString
+            rstrMsg = ex.Message & vbCrLf & vbCrLf & Name & vbCrLf & sf.GetMethod.Name
+        Finally
+            Try
+                If rfrmFK02 IsNot Nothing Then
+                    rfrmFK02.Dispose()
+                    rfrmFK02 = Nothing
+                End If
+            Catch ex As Exception
+            End Try
+            Try
+                If rdtsFK02List IsNot Nothing Then
+                    rdtsFK02List.Dispose()
+                    rdtsFK02List = Nothing
+                End If
+            Catch ex As Exception
+            End Try
+            If rstrMsg <> "" Then
+                MessageBox.Show(rstrMsg, C_MODULE_NAME, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            End If
+        End Try
+        Return rintRtn
+    End Function
+
+    ' Merged from 084_MiteRio/src/FK02.vb, 072_MiteRio/src/FK02.vb: members that callers use and this copy lacks.
+    Public Structure gtypKousyu_Rec
+        Dim KOUSYU_CD As String
+        Dim KOUSYU_NM As String
+
+        Public Sub Initialize()
+            Me.KOUSYU_CD = ""
+            Me.KOUSYU_NM = ""
+        End Sub
+    End Structure
+    Public Structure gtypKeijou_Rec
+
+        Dim KEIJOU_CD As String
+        Dim KEIJOU_NM As String
+
+        Public Sub Initialize()
+            Me.KEIJOU_CD = ""
+            Me.KEIJOU_NM = ""
+        End Sub
+
+    End Structure
+    Public Structure gtypTokskRank_Rec
+
+        Dim TOKSK_RANK_CD As String
+        Dim TOKSK_RANK_NM As String
+
+        Public Sub Initialize()
+            Me.TOKSK_RANK_CD = ""
+            Me.TOKSK_RANK_NM = ""
+        End Sub
+
+    End Structure
+    Public Structure gtypHyoumen_Rec
+        Public HYOMEN_CD As String        '表面処理コード、漢字名称コード
+        Public HYOMEN_NM As String           '名称
+        Public METUKE As Decimal        '目付
+
+        Public Sub Initialize()
+            Me.HYOMEN_CD = ""
+            Me.HYOMEN_NM = ""
+            Me.METUKE = 0
+        End Sub
+    End Structure
+    Public Enum FK02Hin_LotFlParam
+        ''' <summary>
+        ''' NotAll and All sit at -1 and 0, outside the concrete codes 1 and 2.
+        ''' FK02Hin_KanseihinParam follows the same pattern.
+        ''' </summary>
+        NotAll = -1
+        All = 0
+        LotFl_Normal = 1
+        LotFl_Lot = 2
+    End Enum
+    Public Enum FK02Hin_KanseihinParam
+        NotAll = -1
+        All = 0
+        Normal = 1
+        Kansei = 2
+    End Enum
+    Public gblnFK02_initCd As String
+    Public Structure gtypGenba_Rec
+        Public TOKSK_CD As String
+        Public GENBA_CD As String
+        Public GENBA_NM1 As String
+        Public GENBA_NM2 As String
+        Public GENBA_RM As String
+        Public TELNO As String
+        Public POST_NO As String
+        Public ADR1 As String
+        Public ADR2 As String
+        Public GOTANTOU As String
+        Public SIYO_KBN As genmSiyoKbn
+        Public Sub Initialize()
+            TOKSK_CD = ""
+            GENBA_CD = ""
+            GENBA_NM1 = ""
+            GENBA_NM2 = ""
+            GENBA_RM = ""
+            TELNO = ""
+            POST_NO = ""
+            ADR1 = ""
+            ADR2 = ""
+            GOTANTOU = ""
+            SIYO_KBN = genmSiyoKbn.SiyoOn
+        End Sub
+    End Structure
+    Public Structure gtypFK02_SearchCondHin
+        Public TokskCd As String
+        Public SirskCd As String
+        Public JigyouCd As String
+        Public ZaikoYou As genmFindZaikoYouhi
+        Public TanpinFl As genmFindTapinFl
+        Public SyokeihiCheckOn As Integer
+        Public SyokeihiLockOn As Integer
+        Public JisyaTasyaFl As genmFindJisyaTasyaFl
+        Public Sub Initialize()
+            TokskCd = ""
+            SirskCd = ""
+            JigyouCd = ""
+            ZaikoYou = genmFindZaikoYouhi.All
+            TanpinFl = genmFindTapinFl.All
+            SyokeihiCheckOn = 0
+            SyokeihiLockOn = 0
+            JisyaTasyaFl = genmFindJisyaTasyaFl.All
+        End Sub
+        ''' <summary>
+        ''' Only TokskCd is tested for Nothing. When it is set, SirskCd and JigyouCd must be set as
+        ''' well, or Trim on them throws.
+        ''' </summary>
+        Public Sub TrimVal()
+            If TokskCd Is Nothing Then Initialize() : Exit Sub
+            TokskCd = TokskCd.Trim
+            SirskCd = SirskCd.Trim
+            JigyouCd = JigyouCd.Trim
+        End Sub
+    End Structure
+    Public gusrFK02_Genba As gtypGenba_Rec
+    Public gusrFK02_SearchCondHin As gtypFK02_SearchCondHin
+    Private Function SqlEsc(ByVal PI_Value As String) As String
+        Return Replace(PI_Value, "'", "''")
+    End Function
+    Public Function FK02_Search_Genba(ByVal PI_TokskCd As String, ByVal PI_GenbaCd As String, ByVal PI_ShowDisp As Boolean, Optional PI_SiyoKbnCond As FK02Siyokbn = FK02Siyokbn.SiyoAll) As Integer
+
+        Dim w_Sql As String = ""
+        Dim w_RtnSQL As Com01Def.Com01Err
+        Dim w_dtSet As DataSet = Nothing
+        Dim w_frmFK02_001 As FRM_FK02_001 = Nothing
+        Dim w_RtnCode As Integer = -255
+        Dim w_ErrMsg As String = ""
+
+        Try
+            genmFK02_Mode = FK02Mode.Genba
+
+            PI_TokskCd = Trim(PI_TokskCd)
+            PI_GenbaCd = Trim(PI_GenbaCd)
+            ' Exits before Initialize, so gusrFK02_Genba keeps the previous result and -255 is
+            ' returned. This box uses the default caption, not C_MODULE_NAME.
+            If PI_TokskCd = "" Then
+                MessageBox.Show("システムエラー：得意先コードを指定してください")
+                Exit Try
+            End If
+
+            gusrFK02_Genba.Initialize()
+
+            '-------------------------------------
+            '現場マスタより必要データを抽出
+            '-------------------------------------
+            w_Sql = ""
+            ' The form text starts at FROM, with no column list at all.
+            If PI_ShowDisp = False Then
+                w_Sql = w_Sql & "SELECT GE.* "
+            End If
+            w_Sql = w_Sql & "FROM"
+            w_Sql = w_Sql & " M33_GENBA AS GE "
+            w_Sql = w_Sql & "WHERE"
+            If PI_ShowDisp = False Then
+                ' A site is identified by customer code and site code together.
+                w_Sql = w_Sql & " GE.TOKSK_CD = '" & SqlEsc(PI_TokskCd) & "' AND"
+                w_Sql = w_Sql & " GE.GENBA_CD = '" & SqlEsc(PI_GenbaCd) & "' AND"
+            End If
+            If PI_SiyoKbnCond = FK02Siyokbn.SiyoOn Then
+                w_Sql = w_Sql & " GE.SIYO_KBN = " & 1 & " AND"
+            ElseIf PI_SiyoKbnCond = FK02Siyokbn.SiyoOff Then
+                w_Sql = w_Sql & " GE.SIYO_KBN = " & 0 & " AND"
+            ElseIf PI_SiyoKbnCond = FK02Siyokbn.SiyoOnTeisi Then
+                w_Sql = w_Sql & " (GE.SIYO_KBN = " & 1 & " OR GE.SIYO_KBN = " & 2 & ") AND"
+            End If
+            w_Sql = w_Sql & " GE.KAISYA_CD = '" & gstrKaiCd & "' "
+
+            If PI_ShowDisp Then
+
+                gblnFK02_Select = False
+                gstrFK02_Sql = w_Sql
+                gusrFK02_Genba.TOKSK_CD = PI_TokskCd
+                w_frmFK02_001 = New FRM_FK02_001
+                w_frmFK02_001.ShowDialog()
+                w_frmFK02_001.Dispose()
+                w_frmFK02_001 = Nothing
+
+                If gblnFK02_Select Then
+                    w_RtnCode = 0
+                Else
+                    w_RtnCode = 100
+                End If
+            Else
+                ' Checked before any query. An empty site code returns 15, the same code as
+                ' Com01Err.Inv, without touching the database.
+                If PI_TokskCd = "" OrElse PI_GenbaCd = "" Then
+                    w_RtnCode = 15
+                    Exit Try
+                End If
+
+                w_dtSet = New DataSet
+                w_RtnSQL = gcnnMain.ExecuteAdapter(w_Sql, w_dtSet, "")
+                If w_RtnSQL <> 0 Then
+                    If w_RtnSQL = Com01Def.Com01Err.Inv Then
+                        w_RtnCode = 15
+                        Exit Try
+                    End If
+                    w_ErrMsg = "現場マスタの読み込みに失敗しました。"
+                    Exit Try
+                End If
+
+                SetGenbaRec(w_dtSet.Tables(0).Rows(0), gusrFK02_Genba)
+
+                w_dtSet.Dispose()
+                w_dtSet = Nothing
+
+                w_RtnCode = 0
+            End If
+            Exit Try
+        Catch ex As Exception
+            Dim st As StackFrame = New StackTrace().GetFrame(0)
+            w_ErrMsg = ex.Message & vbNewLine & vbNewLine & st.GetMethod.ReflectedType.ToString & vbNewLine & st.GetMethod.Name
+        Finally
+
+            ' Cleared here too, although this function neither trims nor reads it.
+            gusrFK02_TokskCdTop = ""
+
+            Try
+                If w_frmFK02_001 IsNot Nothing Then w_frmFK02_001.Dispose()
+            Catch ex As Exception
+            End Try
+
+            Try
+                If w_dtSet IsNot Nothing Then w_dtSet.Dispose()
+            Catch ex As Exception
+            End Try
+
+            If Not w_ErrMsg = "" Then
+                MessageBox.Show(w_ErrMsg, C_MODULE_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            End If
+
+        End Try
+        Return w_RtnCode
+    End Function
+    Public Sub SetGenbaRec(ByRef PI_dtRow As DataRow, ByRef PO_GenbaRec As gtypGenba_Rec)
+
+        PO_GenbaRec.Initialize()
+        PO_GenbaRec.GENBA_CD = CStr(PI_dtRow("GENBA_CD")).Trim
+        PO_GenbaRec.GENBA_NM1 = CStr(PI_dtRow("GENBA_NM1")).Trim
+        PO_GenbaRec.GENBA_NM2 = CStr(PI_dtRow("GENBA_NM2")).Trim
+        PO_GenbaRec.GENBA_RM = CStr(PI_dtRow("GENBA_RM")).Trim
+        PO_GenbaRec.TELNO = CStr(PI_dtRow("TEL1")).Trim
+        PO_GenbaRec.POST_NO = CStr(PI_dtRow("POST_NO")).Trim
+        PO_GenbaRec.ADR1 = CStr(PI_dtRow("ADR1")).Trim
+        PO_GenbaRec.ADR2 = CStr(PI_dtRow("ADR2")).Trim
+        PO_GenbaRec.GOTANTOU = CStr(PI_dtRow("GOTANTOU")).Trim
+        PO_GenbaRec.SIYO_KBN = CType(PI_dtRow("SIYO_KBN"), genmSiyoKbn)
+    End Sub
+    Public Function FK02_Search_Hin(ByVal PI_HinCd As String, ByVal PI_ShowDisp As Boolean, ByRef PI_SearchCond As gtypFK02_SearchCondHin, Optional PI_SiyoKbnCond As FK02Siyokbn = FK02Siyokbn.SiyoAll) As Integer
+
+        Dim w_Sql As String = ""
+        Dim w_RtnSQL As Com01Def.Com01Err
+        Dim w_dtSet As DataSet = Nothing
+        Dim w_frmFK02_001 As FRM_FK02_001 = Nothing
+        Dim w_RtnCode As Integer = -255
+        Dim w_ErrMsg As String = ""
+
+        Try
+
+            PI_HinCd = Trim(PI_HinCd)
+
+            gusrFK02_HinCdTop = Trim(gusrFK02_HinCdTop)
+
+            If PI_SearchCond.JigyouCd Is Nothing Then
+                gusrFK02_SearchCondHin.Initialize()
+            End If
+            ' Assigning a Structure copies it. TrimVal below trims the module's copy, and the
+            ' caller's PI_SearchCond is left unchanged despite being ByRef.
+            gusrFK02_SearchCondHin = PI_SearchCond
+            gusrFK02_SearchCondHin.TrimVal()
+
+            gusrFK02_Hin.Initialize()
+
+            '-------------------------------------
+            '商品マスタより必要データを抽出
+            '-------------------------------------
+            w_Sql = ""
+            ' Only direct lookups add SELECT; the form text starts at the column list.
+            If PI_ShowDisp = False Then
+                w_Sql = w_Sql & "SELECT"
+            End If
+            w_Sql = w_Sql & " HN.HIN_CD, HN.HIN_KM, HN.HIN_NM, "
+            w_Sql = w_Sql & " HN.*,"
+            w_Sql = w_Sql & " ISNULL(HNB1.HIN_BNR_NM, '') AS HIN_BNR_NM1,"
+            w_Sql = w_Sql & " ISNULL(HNB2.HIN_BNR_NM, '') AS HIN_BNR_NM2,"
+            w_Sql = w_Sql & " ISNULL(HNB3.HIN_BNR_NM, '') AS HIN_BNR_NM3,"
+            w_Sql = w_Sql & " ISNULL(HNS.HIN_SYU_RM, '') AS HIN_SYU_RM,"
+            ' Falls back to 0, which SetHinRec casts to genmHinSyuBnr without checking.
+            w_Sql = w_Sql & " ISNULL(HNS.HIN_SYU_BNR, 0) AS HIN_SYU_BNR,"
+
+            ' The first one-shot code that is set decides which print table is joined; the
+            ' customer code wins when both are set. Both alias columns are always produced, as ''
+            ' when not joined, so SetHinRec can read them without checking.
+            If Not gusrFK02_HinOutTokskCd = "" Then
+                w_Sql = w_Sql & " ISNULL(M09.HIN_NM, '') AS M09_HIN_NM,"
+                w_Sql = w_Sql & " '' AS M10_HIN_NM,"
+            ElseIf Not gusrFK02_HinOutSirskCd = "" Then
+                w_Sql = w_Sql & " '' AS M09_HIN_NM,"
+                w_Sql = w_Sql & " ISNULL(M10.HIN_NM, '') AS M10_HIN_NM,"
+            Else
+                w_Sql = w_Sql & " '' AS M09_HIN_NM,"
+                w_Sql = w_Sql & " '' AS M10_HIN_NM,"
+            End If
+
+            ' These two fall back to a single space, not ''. SetHinRec trims them, so a missing
+            ' customer or supplier still ends up as an empty string.
+            w_Sql = w_Sql & " ISNULL(TK.TOKSK_RM, ' ') AS TOKSK_RM,"
+            w_Sql = w_Sql & " ISNULL(SR.SIRSK_RM, ' ') AS SIRSK_RM "
+            w_Sql = w_Sql & "FROM"
+            w_Sql = w_Sql & " M52_HIN AS HN "
+            ' Category names are matched per level: level 2 under its level-1 code, and level 3
+            ' under its level-1 and level-2 codes. The category searches below use the same keys.
+            w_Sql = w_Sql & " LEFT JOIN M51_HIN_BNR AS HNB1 ON "
+            w_Sql = w_Sql & " HNB1.HIN_BNR_KBN = '1' AND"
+            w_Sql = w_Sql & " HNB1.HIN_BNR_CD = HN.HIN_BNR_CD1 AND "
+            w_Sql = w_Sql & " HNB1.KAISYA_CD = '" & gstrKaiCd & "' "
+            w_Sql = w_Sql & " LEFT JOIN M51_HIN_BNR AS HNB2 ON "
+            w_Sql = w_Sql & " HNB2.HIN_BNR_KBN = '2' AND"
+            w_Sql = w_Sql & " HNB2.HIN_BNR_CD1 = HN.HIN_BNR_CD1 AND "
+            w_Sql = w_Sql & " HNB2.HIN_BNR_CD = HN.HIN_BNR_CD2 AND "
+            w_Sql = w_Sql & " HNB2.KAISYA_CD = '" & gstrKaiCd & "' "
+            w_Sql = w_Sql & " LEFT JOIN M51_HIN_BNR AS HNB3 ON "
+            w_Sql = w_Sql & " HNB3.HIN_BNR_KBN = '3' AND"
+            w_Sql = w_Sql & " HNB3.HIN_BNR_CD1 = HN.HIN_BNR_CD1 AND "
+            w_Sql = w_Sql & " HNB3.HIN_BNR_CD2 = HN.HIN_BNR_CD2 AND "
+            w_Sql = w_Sql & " HNB3.HIN_BNR_CD = HN.HIN_BNR_CD3 AND "
+            w_Sql = w_Sql & " HNB3.KAISYA_CD = '" & gstrKaiCd & "' "
+            w_Sql = w_Sql & " LEFT JOIN M62_HIN_SYU AS HNS ON "
+            w_Sql = w_Sql & " HNS.HIN_SYU_CD = HN.HIN_SYU_CD AND "
+            w_Sql = w_Sql & " HNS.KAISYA_CD = '" & gstrKaiCd & "' "
+            w_Sql = w_Sql & " LEFT JOIN M32_TOKSK AS TK ON "
+            w_Sql = w_Sql & " TK.TOKSK_CD = HN.TOKSK_CD AND"
+            w_Sql = w_Sql & " TK.KAISYA_CD = '" & gstrKaiCd & "' "
+            w_Sql = w_Sql & " LEFT JOIN M42_SIRSK AS SR ON "
+            w_Sql = w_Sql & " SR.SIRSK_CD = HN.SIRSK_CD AND "
+            w_Sql = w_Sql & " SR.KAISYA_CD = '" & gstrKaiCd & "' "
+            If Not gusrFK02_HinOutTokskCd = "" Then
+                w_Sql = w_Sql & " LEFT JOIN M09_TOKSK_HIN_INSATU AS M09 ON "
+                w_Sql = w_Sql & " M09.TOKSK_CD = '" & SqlEsc(gusrFK02_HinOutTokskCd) & "' AND "
+                w_Sql = w_Sql & " M09.HIN_CD = HN.HIN_CD AND "
+                w_Sql = w_Sql & " M09.KAISYA_CD = '" & gstrKaiCd & "' "
+
+            ElseIf Not gusrFK02_HinOutSirskCd = "" Then
+                w_Sql = w_Sql & " LEFT JOIN M10_SIRSK_HIN_INSATU AS M10 ON "
+                w_Sql = w_Sql & " M10.SIRSK_CD = '" & SqlEsc(gusrFK02_HinOutSirskCd) & "' AND "
+                w_Sql = w_Sql & " M10.HIN_CD = HN.HIN_CD AND "
+                w_Sql = w_Sql & " M10.KAISYA_CD = '" & gstrKaiCd & "' "
+            End If
+            w_Sql = w_Sql & "WHERE "
+            If PI_ShowDisp = False Then
+                w_Sql = w_Sql & " HN.HIN_CD = '" & SqlEsc(PI_HinCd) & "' AND"
+            End If
+            If PI_SiyoKbnCond = FK02Siyokbn.SiyoOn Then
+                w_Sql = w_Sql & " HN.SIYO_KBN = " & 1 & " AND"
+            ElseIf PI_SiyoKbnCond = FK02Siyokbn.SiyoOff Then
+                w_Sql = w_Sql & " HN.SIYO_KBN = " & 0 & " AND"
+            End If
+            ' Conditions are read from the module's trimmed copy, not from PI_SearchCond.
+            With gusrFK02_SearchCondHin
+                ' Only Need adds a condition; every other value adds none.
+                If .ZaikoYou = genmFindZaikoYouhi.Need Then
+                    w_Sql = w_Sql & " HN.ZAIKO_YOUHI = 1 AND"
+                End If
+                ' The enum's numeric value is written into the SQL, so its members must match the
+                ' TANPIN_FL codes stored in M52_HIN.
+                If Not .TanpinFl = genmFindTapinFl.All Then
+                    w_Sql = w_Sql & " HN.TANPIN_FL = " & .TanpinFl & " AND"
+                End If
+
+                ' Bit test against FK02Hin_SyokeihiParam. A value of 1 adds ( HN.SYOKEIHI_FL = 0
+                ' ), 2 adds ( HN.SYOKEIHI_FL = 1 ), and 3 adds ( HN.SYOKEIHI_FL = 0 OR
+                ' HN.SYOKEIHI_FL = 1 ). Other bits are not read.
+                If Not .SyokeihiCheckOn = 0 Then
+                    Dim w_SyokeihiWhere As String = ""
+                    If Not (.SyokeihiCheckOn And FK02Hin_SyokeihiParam.Normal) = 0 Then
+                        w_SyokeihiWhere = " HN.SYOKEIHI_FL = 0 "
+                    End If
+                    If Not (.SyokeihiCheckOn And FK02Hin_SyokeihiParam.Syokeihi) = 0 Then
+                        If Not w_SyokeihiWhere = "" Then
+                            w_SyokeihiWhere = w_SyokeihiWhere & " OR "
+                        End If
+                        w_SyokeihiWhere = w_SyokeihiWhere & " HN.SYOKEIHI_FL = 1 "
+                    End If
+                    w_Sql = w_Sql & " (" & w_SyokeihiWhere & ") AND "
+                End If
+
+            End With
+            w_Sql = w_Sql & " HN.KAISYA_CD = '" & gstrKaiCd & "' "
+
+            If PI_ShowDisp Then
+                ' The mode is set only on the form path, as in the other searches that share this
+                ' pattern.
+                genmFK02_Mode = FK02Mode.Hin
+                gblnFK02_Select = False
+                gstrFK02_Sql = w_Sql
+                w_frmFK02_001 = New FRM_FK02_001
+                w_frmFK02_001.ShowDialog()
+                w_frmFK02_001.Dispose()
+                w_frmFK02_001 = Nothing
+
+                If gblnFK02_Select Then
+                    w_RtnCode = 0
+                Else
+                    w_RtnCode = 100
+                End If
+            Else
+                w_dtSet = New DataSet
+                w_RtnSQL = gcnnMain.ExecuteAdapter(w_Sql, w_dtSet, "")
+                If w_RtnSQL <> 0 Then
+                    If w_RtnSQL = Com01Def.Com01Err.Inv Then
+                        w_RtnCode = 15
+                        Exit Try
+                    End If
+                    w_ErrMsg = "商品マスタの読み込みに失敗しました。"
+                    Exit Try
+                End If
+
+                ' SetHinRec needs every HN.* column plus the aliases built above.
+                SetHinRec(w_dtSet.Tables(0).Rows(0), gusrFK02_Hin)
+
+                w_dtSet.Dispose()
+                w_dtSet = Nothing
+
+                w_RtnCode = 0
+            End If
+            Exit Try
+        Catch ex As Exception
+            Dim st As StackFrame = New StackTrace().GetFrame(0)
+            w_ErrMsg = ex.Message & vbNewLine & vbNewLine & st.GetMethod.ReflectedType.ToString & vbNewLine & st.GetMethod.Name
+        Finally
+            ' All three one-shot inputs are cleared whatever the outcome.
+            gusrFK02_HinCdTop = ""
+            gusrFK02_HinOutTokskCd = ""
+            gusrFK02_HinOutSirskCd = ""
+            Try
+                If w_frmFK02_001 IsNot Nothing Then w_frmFK02_001.Dispose()
+            Catch ex As Exception
+            End Try
+
+            Try
+                If w_dtSet IsNot Nothing Then w_dtSet.Dispose()
+            Catch ex As Exception
+            End Try
+
+            If Not w_ErrMsg = "" Then
+                MessageBox.Show(w_ErrMsg, C_MODULE_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            End If
+
+        End Try
+        Return w_RtnCode
+    End Function
+
+    ' 鋼種・形状・得意先ランク・表面処理・加工種別の参照結果
+    Public gusrFK02_Kousyu As gtypKousyu_Rec
+    Public gusrFK02_Keijou As gtypKeijou_Rec
+    Public gusrFK02_TokskRank As gtypTokskRank_Rec
+    Public gusrFK02_Hyoumen As gtypHyoumen_Rec
+    Public gusrFK02_KakouSyu As gtypBnr_Rec
+
+    '---------------------------------------------------------------------------
+    '   機能：商品マスタ検索（消耗品・完成品・ロット管理の指定付き）
+    '
+    '   引数：PI_HinCd ～ PI_ZaikoYou = 10引数の FK02_Search_Hin と同じ
+    '         PI_SyokeihiCheckOn/LockOn  = 消耗品チェックの初期値・ロック(画面表示時)
+    '         PI_KanseihinCheckOn/LockOn = 完成品(FK02Hin_KanseihinParam)
+    '         PI_LotFlCheckOn/LockOn     = ロット管理(FK02Hin_LotFlParam)
+    '         PI_TanpinFl                = 単品フラグ(All:条件なし)
+    '
+    '  戻値：0    = 正常
+    '      ：-255 = エラー
+    '      ：100  = 該当データなし
+    '      ：15   = データなし
+    '---------------------------------------------------------------------------
+    Public Function FK02_Search_Hin(ByVal PI_HinCd As String,
+                                    ByVal PI_ShowDisp As Boolean,
+                                    ByVal PI_SiyoKbnCond As FK02Siyokbn,
+                                    ByVal PI_TokskCd As String,
+                                    ByVal PI_SirskCd As String,
+                                    ByVal PI_JigyouCd As String,
+                                    ByVal PI_ZaikoYou As Integer,
+                                    ByVal PI_SyokeihiCheckOn As Integer,
+                                    ByVal PI_SyokeihiLockOn As Integer,
+                                    ByVal PI_KanseihinCheckOn As Integer,
+                                    ByVal PI_KanseihinLockOn As Integer,
+                                    ByVal PI_LotFlCheckOn As Integer,
+                                    ByVal PI_LotFlLockOn As Integer,
+                                    Optional ByVal PI_TanpinFl As genmFindTapinFl = genmFindTapinFl.All) As Integer
+
+        ' The search itself is the 10-argument one: it reads these conditions (a lookup by code
+        ' filters on them, the dialog gets them as the initial state of its check boxes) and clears
+        ' them in its Finally. -1 there means no M59 exclusion.
+        m_HinKanseihinCheckOn = PI_KanseihinCheckOn
+        m_HinKanseihinLockOn = PI_KanseihinLockOn
+        m_HinLotFlCheckOn = PI_LotFlCheckOn
+        m_HinLotFlLockOn = PI_LotFlLockOn
+        m_HinTanpinFl = PI_TanpinFl
+        Return FK02_Search_Hin(PI_HinCd, PI_ShowDisp, PI_SiyoKbnCond, PI_TokskCd, PI_SirskCd, PI_JigyouCd,
+                               PI_ZaikoYou, -1, PI_SyokeihiCheckOn, PI_SyokeihiLockOn)
+    End Function
+
+    '---------------------------------------------------------------------------
+    '   機能：鋼種マスタ検索
+    '
+    '   引数：PI_Cd         = 取得する鋼種コード
+    '         PI_ShowDisp   = False:画面非表示  True:画面表示
+    '
+    '  戻値：0    = 正常
+    '      ：-255 = エラー
+    '      ：100  = 該当データなし
+    '      ：15   = データなし
+    '---------------------------------------------------------------------------
+    Public Function FK02_Search_Kousyu(ByVal PI_Cd As String,
+                                       ByVal PI_ShowDisp As Boolean) As Integer
+
+        ' 鋼種 lookup into gusrFK02_Kousyu (M11_KOUSYU), in the pattern of FK02_Search_Kaisyu.
+        Dim rrtnSQL As Com01Err ' SQL関連リターンコード
+        Dim rstrSQL As String ' SQL文
+        Dim rdtsFK02List As DataSet = Nothing ' 情報を取得するデータセット
+        Dim rfrmFK02 As FRM_FK02_002 = Nothing ' データ選択するフォーム
+
+        Dim rintRtn As Integer = -255 ' 処理結果
+        Dim rstrMsg As String = ""
+
+        Try
+            ' 初期処理
+            PI_Cd = Trim(PI_Cd)
+            gusrFK02_Kousyu.Initialize()
+            ' データを抽出するためのＳＱＬ文の作成
+            rstrSQL = ""
+            rstrSQL += "SELECT "
+            rstrSQL += " KOUSYU_CD, KOUSYU_NM "
+            rstrSQL += "FROM"
+            rstrSQL += " M11_KOUSYU "
+            rstrSQL += "WHERE"
+            ' 抽出されたデータを取得する
+            If PI_ShowDisp = True Then
+                ' The dialog runs this text as it stands and adds ORDER BY KOUSYU_CD.
+                rstrSQL += " KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
+                genmFK02_Mode = FK02Mode.Kousyu
+                gblnFK02_Select = False
+                gstrFK02_Sql = rstrSQL
+                rfrmFK02 = New FRM_FK02_002
+                rfrmFK02.ShowDialog()
+                rfrmFK02.Dispose()
+                rfrmFK02 = Nothing
+                If gblnFK02_Select = True Then
+                    rintRtn = 0
+                Else
+                    rintRtn = 100
+                End If
+            Else
+                rstrSQL += " KOUSYU_CD = @CD AND"
+                rstrSQL += " KAISYA_CD = @KAISYA_CD "
+                rdtsFK02List = New DataSet
+                rrtnSQL = FK01.gcnnMain.ExecuteAdapter(rstrSQL, rdtsFK02List, "", New System.Data.SqlClient.SqlParameter() {
+                                                       New System.Data.SqlClient.SqlParameter("@CD", PI_Cd),
+                                                       New System.Data.SqlClient.SqlParameter("@KAISYA_CD", FK01.gstrKaiCd)})
+                If rrtnSQL <> Com01Err.Ok Then
+                    If rrtnSQL = Com01Err.Inv Then
+                        rintRtn = 15
+                    Else
+                        rstrMsg = "鋼種マスタの読み込みに失敗しました。"
+                    End If
+                    Exit Try
+                End If
+                With gusrFK02_Kousyu
+                    .KOUSYU_CD = CStr(rdtsFK02List.Tables(0).Rows(0).Item("KOUSYU_CD")).Trim()
+                    .KOUSYU_NM = CStr(rdtsFK02List.Tables(0).Rows(0).Item("KOUSYU_NM")).Trim()
+                End With
+                rdtsFK02List.Dispose()
+                rdtsFK02List = Nothing
+                rintRtn = 0
+            End If
+
+        Catch ex As Exception
+            Dim T As New StackTrace
+            Dim sf As StackFrame
+            Dim Name As String
+
+            sf = T.GetFrame(0)
+            Name = sf.GetMethod.ReflectedType.ToString
+            rstrMsg = ex.Message & vbCrLf & vbCrLf & Name & vbCrLf & sf.GetMethod.Name
+        Finally
+            Try
+                If rfrmFK02 IsNot Nothing Then
+                    rfrmFK02.Dispose()
+                    rfrmFK02 = Nothing
+                End If
+            Catch ex As Exception
+            End Try
+            Try
+                If rdtsFK02List IsNot Nothing Then
+                    rdtsFK02List.Dispose()
+                    rdtsFK02List = Nothing
+                End If
+            Catch ex As Exception
+            End Try
+            If rstrMsg <> "" Then
+                MessageBox.Show(rstrMsg, C_MODULE_NAME, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            End If
+        End Try
+        Return rintRtn
+    End Function
+
+    '---------------------------------------------------------------------------
+    '   機能：形状マスタ検索
+    '
+    '   引数：PI_Cd         = 取得する形状コード
+    '         PI_ShowDisp   = False:画面非表示  True:画面表示
+    '         PI_DefSet     = 初期値区分(このマスタには項目がないため条件にしない)
+    '
+    '  戻値：0    = 正常
+    '      ：-255 = エラー
+    '      ：100  = 該当データなし
+    '      ：15   = データなし
+    '---------------------------------------------------------------------------
+    Public Function FK02_Search_Keijou(ByVal PI_Cd As String,
+                                       ByVal PI_ShowDisp As Boolean,
+                                       Optional ByVal PI_DefSet As FKDef.genmMitTekiDefSet = genmMitTekiDefSet.None) As Integer
+
+        ' 形状 lookup into gusrFK02_Keijou (M12_KEIJOU), in the pattern of FK02_Search_Kaisyu. The table has no DEF_SET
+        ' column (db/01_tables.sql), so PI_DefSet, which FK02_Search_MitTekiyo uses for an empty
+        ' code, adds no condition here; the callers pass None.
+        Dim rrtnSQL As Com01Err ' SQL関連リターンコード
+        Dim rstrSQL As String ' SQL文
+        Dim rdtsFK02List As DataSet = Nothing ' 情報を取得するデータセット
+        Dim rfrmFK02 As FRM_FK02_002 = Nothing ' データ選択するフォーム
+
+        Dim rintRtn As Integer = -255 ' 処理結果
+        Dim rstrMsg As String = ""
+
+        Try
+            ' 初期処理
+            PI_Cd = Trim(PI_Cd)
+            gusrFK02_Keijou.Initialize()
+            ' データを抽出するためのＳＱＬ文の作成
+            rstrSQL = ""
+            rstrSQL += "SELECT "
+            rstrSQL += " KEIJOU_CD, KEIJOU_NM "
+            rstrSQL += "FROM"
+            rstrSQL += " M12_KEIJOU "
+            rstrSQL += "WHERE"
+            ' 抽出されたデータを取得する
+            If PI_ShowDisp = True Then
+                ' The dialog runs this text as it stands and adds ORDER BY KEIJOU_CD.
+                rstrSQL += " KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
+                genmFK02_Mode = FK02Mode.Keijou
+                gblnFK02_Select = False
+                gstrFK02_Sql = rstrSQL
+                rfrmFK02 = New FRM_FK02_002
+                rfrmFK02.ShowDialog()
+                rfrmFK02.Dispose()
+                rfrmFK02 = Nothing
+                If gblnFK02_Select = True Then
+                    rintRtn = 0
+                Else
+                    rintRtn = 100
+                End If
+            Else
+                rstrSQL += " KEIJOU_CD = @CD AND"
+                rstrSQL += " KAISYA_CD = @KAISYA_CD "
+                rdtsFK02List = New DataSet
+                rrtnSQL = FK01.gcnnMain.ExecuteAdapter(rstrSQL, rdtsFK02List, "", New System.Data.SqlClient.SqlParameter() {
+                                                       New System.Data.SqlClient.SqlParameter("@CD", PI_Cd),
+                                                       New System.Data.SqlClient.SqlParameter("@KAISYA_CD", FK01.gstrKaiCd)})
+                If rrtnSQL <> Com01Err.Ok Then
+                    If rrtnSQL = Com01Err.Inv Then
+                        rintRtn = 15
+                    Else
+                        rstrMsg = "形状マスタの読み込みに失敗しました。"
+                    End If
+                    Exit Try
+                End If
+                With gusrFK02_Keijou
+                    .KEIJOU_CD = CStr(rdtsFK02List.Tables(0).Rows(0).Item("KEIJOU_CD")).Trim()
+                    .KEIJOU_NM = CStr(rdtsFK02List.Tables(0).Rows(0).Item("KEIJOU_NM")).Trim()
+                End With
+                rdtsFK02List.Dispose()
+                rdtsFK02List = Nothing
+                rintRtn = 0
+            End If
+
+        Catch ex As Exception
+            Dim T As New StackTrace
+            Dim sf As StackFrame
+            Dim Name As String
+
+            sf = T.GetFrame(0)
+            Name = sf.GetMethod.ReflectedType.ToString
+            rstrMsg = ex.Message & vbCrLf & vbCrLf & Name & vbCrLf & sf.GetMethod.Name
+        Finally
+            Try
+                If rfrmFK02 IsNot Nothing Then
+                    rfrmFK02.Dispose()
+                    rfrmFK02 = Nothing
+                End If
+            Catch ex As Exception
+            End Try
+            Try
+                If rdtsFK02List IsNot Nothing Then
+                    rdtsFK02List.Dispose()
+                    rdtsFK02List = Nothing
+                End If
+            Catch ex As Exception
+            End Try
+            If rstrMsg <> "" Then
+                MessageBox.Show(rstrMsg, C_MODULE_NAME, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            End If
+        End Try
+        Return rintRtn
+    End Function
+
+    '---------------------------------------------------------------------------
+    '   機能：得意先ランクマスタ検索
+    '
+    '   引数：PI_Cd         = 取得する得意先ランクコード
+    '         PI_ShowDisp   = False:画面非表示  True:画面表示
+    '         PI_DefSet     = 初期値区分(このマスタには項目がないため条件にしない)
+    '
+    '  戻値：0    = 正常
+    '      ：-255 = エラー
+    '      ：100  = 該当データなし
+    '      ：15   = データなし
+    '---------------------------------------------------------------------------
+    Public Function FK02_Search_ToskRank(ByVal PI_Cd As String,
+                                         ByVal PI_ShowDisp As Boolean,
+                                         Optional ByVal PI_DefSet As FKDef.genmMitTekiDefSet = genmMitTekiDefSet.None) As Integer
+
+        ' 得意先ランク lookup into gusrFK02_TokskRank (M39_TOKSK_RANK), in the pattern of FK02_Search_Kaisyu. The table has no DEF_SET
+        ' column (db/01_tables.sql), so PI_DefSet, which FK02_Search_MitTekiyo uses for an empty
+        ' code, adds no condition here; the callers pass None.
+        Dim rrtnSQL As Com01Err ' SQL関連リターンコード
+        Dim rstrSQL As String ' SQL文
+        Dim rdtsFK02List As DataSet = Nothing ' 情報を取得するデータセット
+        Dim rfrmFK02 As FRM_FK02_002 = Nothing ' データ選択するフォーム
+
+        Dim rintRtn As Integer = -255 ' 処理結果
+        Dim rstrMsg As String = ""
+
+        Try
+            ' 初期処理
+            PI_Cd = Trim(PI_Cd)
+            gusrFK02_TokskRank.Initialize()
+            ' データを抽出するためのＳＱＬ文の作成
+            rstrSQL = ""
+            rstrSQL += "SELECT "
+            rstrSQL += " TOKSK_RANK_CD, TOKSK_RANK_NM "
+            rstrSQL += "FROM"
+            rstrSQL += " M39_TOKSK_RANK "
+            rstrSQL += "WHERE"
+            ' 抽出されたデータを取得する
+            If PI_ShowDisp = True Then
+                ' The dialog runs this text as it stands and adds ORDER BY TOKSK_RANK_CD.
+                rstrSQL += " KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
+                genmFK02_Mode = FK02Mode.TokskRank
+                gblnFK02_Select = False
+                gstrFK02_Sql = rstrSQL
+                rfrmFK02 = New FRM_FK02_002
+                rfrmFK02.ShowDialog()
+                rfrmFK02.Dispose()
+                rfrmFK02 = Nothing
+                If gblnFK02_Select = True Then
+                    rintRtn = 0
+                Else
+                    rintRtn = 100
+                End If
+            Else
+                rstrSQL += " TOKSK_RANK_CD = @CD AND"
+                rstrSQL += " KAISYA_CD = @KAISYA_CD "
+                rdtsFK02List = New DataSet
+                rrtnSQL = FK01.gcnnMain.ExecuteAdapter(rstrSQL, rdtsFK02List, "", New System.Data.SqlClient.SqlParameter() {
+                                                       New System.Data.SqlClient.SqlParameter("@CD", PI_Cd),
+                                                       New System.Data.SqlClient.SqlParameter("@KAISYA_CD", FK01.gstrKaiCd)})
+                If rrtnSQL <> Com01Err.Ok Then
+                    If rrtnSQL = Com01Err.Inv Then
+                        rintRtn = 15
+                    Else
+                        rstrMsg = "得意先ランクマスタの読み込みに失敗しました。"
+                    End If
+                    Exit Try
+                End If
+                With gusrFK02_TokskRank
+                    .TOKSK_RANK_CD = CStr(rdtsFK02List.Tables(0).Rows(0).Item("TOKSK_RANK_CD")).Trim()
+                    .TOKSK_RANK_NM = CStr(rdtsFK02List.Tables(0).Rows(0).Item("TOKSK_RANK_NM")).Trim()
+                End With
+                rdtsFK02List.Dispose()
+                rdtsFK02List = Nothing
+                rintRtn = 0
+            End If
+
+        Catch ex As Exception
+            Dim T As New StackTrace
+            Dim sf As StackFrame
+            Dim Name As String
+
+            sf = T.GetFrame(0)
+            Name = sf.GetMethod.ReflectedType.ToString
+            rstrMsg = ex.Message & vbCrLf & vbCrLf & Name & vbCrLf & sf.GetMethod.Name
+        Finally
+            Try
+                If rfrmFK02 IsNot Nothing Then
+                    rfrmFK02.Dispose()
+                    rfrmFK02 = Nothing
+                End If
+            Catch ex As Exception
+            End Try
+            Try
+                If rdtsFK02List IsNot Nothing Then
+                    rdtsFK02List.Dispose()
+                    rdtsFK02List = Nothing
+                End If
+            Catch ex As Exception
+            End Try
+            If rstrMsg <> "" Then
+                MessageBox.Show(rstrMsg, C_MODULE_NAME, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            End If
+        End Try
+        Return rintRtn
+    End Function
+
+    '---------------------------------------------------------------------------
+    '   機能：表面処理マスタ検索
+    '
+    '   引数：PI_Cd         = 取得する表面処理コード
+    '         PI_ShowDisp   = False:画面非表示  True:画面表示
+    '
+    '  戻値：0    = 正常
+    '      ：-255 = エラー
+    '      ：100  = 該当データなし
+    '      ：15   = データなし
+    '---------------------------------------------------------------------------
+    Public Function FK02_Search_Hyoumen(ByVal PI_Cd As String,
+                                        ByVal PI_ShowDisp As Boolean) As Integer
+
+        ' 表面処理 lookup into gusrFK02_Hyoumen (M67_HYOMEN), in the pattern of FK02_Search_Kaisyu.
+        Dim rrtnSQL As Com01Err ' SQL関連リターンコード
+        Dim rstrSQL As String ' SQL文
+        Dim rdtsFK02List As DataSet = Nothing ' 情報を取得するデータセット
+        Dim rfrmFK02 As FRM_FK02_002 = Nothing ' データ選択するフォーム
+
+        Dim rintRtn As Integer = -255 ' 処理結果
+        Dim rstrMsg As String = ""
+
+        Try
+            ' 初期処理
+            PI_Cd = Trim(PI_Cd)
+            gusrFK02_Hyoumen.Initialize()
+            ' データを抽出するためのＳＱＬ文の作成
+            rstrSQL = ""
+            rstrSQL += "SELECT "
+            rstrSQL += " HYOMEN_CD, HYOMEN_NM, METUKE "
+            rstrSQL += "FROM"
+            rstrSQL += " M67_HYOMEN "
+            rstrSQL += "WHERE"
+            ' 抽出されたデータを取得する
+            If PI_ShowDisp = True Then
+                ' The dialog runs this text as it stands and adds ORDER BY HYOMEN_CD.
+                rstrSQL += " KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
+                genmFK02_Mode = FK02Mode.Hyoumen
+                gblnFK02_Select = False
+                gstrFK02_Sql = rstrSQL
+                rfrmFK02 = New FRM_FK02_002
+                rfrmFK02.ShowDialog()
+                rfrmFK02.Dispose()
+                rfrmFK02 = Nothing
+                If gblnFK02_Select = True Then
+                    rintRtn = 0
+                Else
+                    rintRtn = 100
+                End If
+            Else
+                rstrSQL += " HYOMEN_CD = @CD AND"
+                rstrSQL += " KAISYA_CD = @KAISYA_CD "
+                rdtsFK02List = New DataSet
+                rrtnSQL = FK01.gcnnMain.ExecuteAdapter(rstrSQL, rdtsFK02List, "", New System.Data.SqlClient.SqlParameter() {
+                                                       New System.Data.SqlClient.SqlParameter("@CD", PI_Cd),
+                                                       New System.Data.SqlClient.SqlParameter("@KAISYA_CD", FK01.gstrKaiCd)})
+                If rrtnSQL <> Com01Err.Ok Then
+                    If rrtnSQL = Com01Err.Inv Then
+                        rintRtn = 15
+                    Else
+                        rstrMsg = "表面処理マスタの読み込みに失敗しました。"
+                    End If
+                    Exit Try
+                End If
+                With gusrFK02_Hyoumen
+                    .HYOMEN_CD = CStr(rdtsFK02List.Tables(0).Rows(0).Item("HYOMEN_CD")).Trim()
+                    .HYOMEN_NM = CStr(rdtsFK02List.Tables(0).Rows(0).Item("HYOMEN_NM")).Trim()
+                    .METUKE = CDec(rdtsFK02List.Tables(0).Rows(0).Item("METUKE"))
+                End With
+                rdtsFK02List.Dispose()
+                rdtsFK02List = Nothing
+                rintRtn = 0
+            End If
+
+        Catch ex As Exception
+            Dim T As New StackTrace
+            Dim sf As StackFrame
+            Dim Name As String
+
+            sf = T.GetFrame(0)
+            Name = sf.GetMethod.ReflectedType.ToString
+            rstrMsg = ex.Message & vbCrLf & vbCrLf & Name & vbCrLf & sf.GetMethod.Name
+        Finally
+            Try
+                If rfrmFK02 IsNot Nothing Then
+                    rfrmFK02.Dispose()
+                    rfrmFK02 = Nothing
+                End If
+            Catch ex As Exception
+            End Try
+            Try
+                If rdtsFK02List IsNot Nothing Then
+                    rdtsFK02List.Dispose()
+                    rdtsFK02List = Nothing
+                End If
+            Catch ex As Exception
+            End Try
+            If rstrMsg <> "" Then
+                MessageBox.Show(rstrMsg, C_MODULE_NAME, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            End If
+        End Try
+        Return rintRtn
+    End Function
+
+    '---------------------------------------------------------------------------
+    '   機能：加工種別マスタ検索
+    '
+    '   引数：PI_Cd         = 取得する加工種別コード
+    '         PI_ShowDisp   = False:画面非表示  True:画面表示
+    '
+    '  戻値：0    = 正常
+    '      ：-255 = エラー
+    '      ：100  = 該当データなし
+    '      ：15   = データなし
+    '---------------------------------------------------------------------------
+    Public Function FK02_Search_KakouSyu(ByVal PI_Cd As String,
+                                         ByVal PI_ShowDisp As Boolean) As Integer
+
+        ' 加工種別 lookup into gusrFK02_KakouSyu (M68_KAKOUSYU), in the pattern of FK02_Search_Kaisyu. The dialog binds
+        ' BNR_CD and BNR_NM and orders by KAKOUSYU_CD, so the query gives both namings.
+        Dim rrtnSQL As Com01Err ' SQL関連リターンコード
+        Dim rstrSQL As String ' SQL文
+        Dim rdtsFK02List As DataSet = Nothing ' 情報を取得するデータセット
+        Dim rfrmFK02 As FRM_FK02_002 = Nothing ' データ選択するフォーム
+
+        Dim rintRtn As Integer = -255 ' 処理結果
+        Dim rstrMsg As String = ""
+
+        Try
+            ' 初期処理
+            PI_Cd = Trim(PI_Cd)
+            gusrFK02_KakouSyu.Initialize()
+            ' データを抽出するためのＳＱＬ文の作成
+            rstrSQL = ""
+            rstrSQL += "SELECT "
+            rstrSQL += " KAKOUSYU_CD, KAKOUSYU_CD AS BNR_CD, KAKOUSYU_NM AS BNR_NM "
+            rstrSQL += "FROM"
+            rstrSQL += " M68_KAKOUSYU "
+            rstrSQL += "WHERE"
+            ' 抽出されたデータを取得する
+            If PI_ShowDisp = True Then
+                ' The dialog runs this text as it stands and adds ORDER BY KAKOUSYU_CD.
+                rstrSQL += " KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
+                genmFK02_Mode = FK02Mode.KakouSyu
+                gblnFK02_Select = False
+                gstrFK02_Sql = rstrSQL
+                rfrmFK02 = New FRM_FK02_002
+                rfrmFK02.ShowDialog()
+                rfrmFK02.Dispose()
+                rfrmFK02 = Nothing
+                If gblnFK02_Select = True Then
+                    rintRtn = 0
+                Else
+                    rintRtn = 100
+                End If
+            Else
+                rstrSQL += " KAKOUSYU_CD = @CD AND"
+                rstrSQL += " KAISYA_CD = @KAISYA_CD "
+                rdtsFK02List = New DataSet
+                rrtnSQL = FK01.gcnnMain.ExecuteAdapter(rstrSQL, rdtsFK02List, "", New System.Data.SqlClient.SqlParameter() {
+                                                       New System.Data.SqlClient.SqlParameter("@CD", PI_Cd),
+                                                       New System.Data.SqlClient.SqlParameter("@KAISYA_CD", FK01.gstrKaiCd)})
+                If rrtnSQL <> Com01Err.Ok Then
+                    If rrtnSQL = Com01Err.Inv Then
+                        rintRtn = 15
+                    Else
+                        rstrMsg = "加工種別マスタの読み込みに失敗しました。"
+                    End If
+                    Exit Try
+                End If
+                With gusrFK02_KakouSyu
                     .BNR_CD = CStr(rdtsFK02List.Tables(0).Rows(0).Item("BNR_CD")).Trim()
                     .BNR_NM = CStr(rdtsFK02List.Tables(0).Rows(0).Item("BNR_NM")).Trim()
                 End With

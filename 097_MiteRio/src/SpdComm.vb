@@ -642,8 +642,8 @@ Public Module SpdComm
                                            ByVal PI_DecimalPlaces As Integer, _
                                            ByVal PI_MinValue As Double, _
                                            ByVal PI_MaxValue As Double, _
-                                           ByVal PI_ShowSeparator As Boolean, _
-                                           ByRef PO_ErrMsg As String, _
+                                           Optional ByVal PI_ShowSeparator As Boolean = True, _
+                                           Optional ByRef PO_ErrMsg As String = "", _
                                            Optional ByVal PI_ShowZero As Boolean = True, _
                                            Optional ByVal PI_FixedPoint As Boolean = True, _
                                            Optional ByVal PI_Locked As Boolean = True, _

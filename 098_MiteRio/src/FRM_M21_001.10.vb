@@ -33,7 +33,7 @@ Partial Public Class FRM_M21_001
 
         ' Starts as failure so that any early exit or exception is reported as RTN_INTERNAL_ERR
         ' and triggers the rollback in Finally.
-        KeijouWriteList = FK01.RTN_INTERNAL_ERR
+        KeijouWriteList = Com01Def.FUNCTION_UNDEF_ERR_CODE
 
         Try
 
@@ -41,17 +41,17 @@ Partial Public Class FRM_M21_001
 
             ' A Nothing or empty list counts as success and never opens a transaction.
             If PI_WriteData Is Nothing Then
-                KeijouWriteList = FK01.RTN_OK
+                KeijouWriteList = Com01Def.C_OK
                 Exit Try
             End If
 
             If PI_WriteData.Count = 0 Then
-                KeijouWriteList = FK01.RTN_OK
+                KeijouWriteList = Com01Def.C_OK
                 Exit Try
             End If
 
             'トランザクション
-            If m_clsKeijou.m_Com01.BeginTrans() <> FK01.RTN_OK Then
+            If m_clsKeijou.m_Com01.BeginTrans() <> Com01Def.C_OK Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Try
             End If
@@ -70,7 +70,7 @@ Partial Public Class FRM_M21_001
                                       & ", 対象分類マスタ名: " & radKeijou.Text _
                                       & ", コード：" & rtype.KEIJOU_CD)
                         intRtn = m_clsKeijou.FncDelete(rtype.KEIJOU_CD, False, PO_ErrMsg)
-                        If intRtn <> FK01.RTN_OK Then
+                        If intRtn <> Com01Def.C_OK Then
                             Exit Try
                         End If
 
@@ -79,7 +79,7 @@ Partial Public Class FRM_M21_001
                                       & ", 対象分類マスタ名: " & radKeijou.Text _
                                       & ", コード：" & rtype.KEIJOU_CD)
                         intRtn = m_clsKeijou.FncInsert(rtype, False, PO_ErrMsg)
-                        If intRtn <> FK01.RTN_OK Then
+                        If intRtn <> Com01Def.C_OK Then
                             Exit Try
                         End If
 
@@ -88,7 +88,7 @@ Partial Public Class FRM_M21_001
                                       & ", 対象分類マスタ名: " & radKeijou.Text _
                                       & ", コード：" & rtype.KEIJOU_CD)
                         intRtn = m_clsKeijou.FncUpdate(rtype, False, PO_ErrMsg)
-                        If intRtn <> FK01.RTN_OK Then
+                        If intRtn <> Com01Def.C_OK Then
                             Exit Try
                         End If
                 End Select
@@ -97,7 +97,7 @@ Partial Public Class FRM_M21_001
             m_clsKeijou.m_Com01.Commit()
             blnBeginTran = False
 
-            KeijouWriteList = FK01.RTN_OK
+            KeijouWriteList = Com01Def.C_OK
 
         Catch ex As Exception
             ' Frame 0 is this method, so the message names the class and method where the
@@ -108,7 +108,7 @@ Partial Public Class FRM_M21_001
             ' Rollback runs only when the result is still not OK and a transaction was opened.
             ' Every Exit Try inside the loop leaves the initial RTN_INTERNAL_ERR, so one failed
             ' row undoes all earlier rows of the batch.
-            If KeijouWriteList <> FK01.RTN_OK And blnBeginTran = True Then
+            If KeijouWriteList <> Com01Def.C_OK And blnBeginTran = True Then
                 m_clsKeijou.m_Com01.RollBack()
                 blnBeginTran = False
             End If
@@ -127,7 +127,7 @@ Partial Public Class FRM_M21_001
         Dim rList As List(Of MstDef.gtypBnr) = New List(Of MstDef.gtypBnr)
         Dim rtype As MstDef.gtypBnr
 
-        KousinTokskRank = FK01.RTN_INTERNAL_ERR
+        KousinTokskRank = Com01Def.FUNCTION_UNDEF_ERR_CODE
 
         Try
 
@@ -183,11 +183,11 @@ Partial Public Class FRM_M21_001
 
             ' Error text from the write is shown in Finally below. The caller receives only the
             ' return code.
-            If TokskRankWriteList(rList, strMsg) < FK01.RTN_OK Then
+            If TokskRankWriteList(rList, strMsg) < Com01Def.C_OK Then
                 Exit Try
             End If
 
-            KousinTokskRank = FK01.RTN_OK
+            KousinTokskRank = Com01Def.C_OK
 
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
@@ -217,24 +217,24 @@ Partial Public Class FRM_M21_001
 
         Dim rtype As MstDef.gtypBnr
 
-        TokskRankWriteList = FK01.RTN_INTERNAL_ERR
+        TokskRankWriteList = Com01Def.FUNCTION_UNDEF_ERR_CODE
 
         Try
 
             PO_ErrMsg = ""
 
             If PI_WriteData Is Nothing Then
-                TokskRankWriteList = FK01.RTN_OK
+                TokskRankWriteList = Com01Def.C_OK
                 Exit Try
             End If
 
             If PI_WriteData.Count = 0 Then
-                TokskRankWriteList = FK01.RTN_OK
+                TokskRankWriteList = Com01Def.C_OK
                 Exit Try
             End If
 
             'トランザクション
-            If m_clsTokskRank.m_Com01.BeginTrans() <> FK01.RTN_OK Then
+            If m_clsTokskRank.m_Com01.BeginTrans() <> Com01Def.C_OK Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Try
             End If
@@ -250,7 +250,7 @@ Partial Public Class FRM_M21_001
                                       & ", 対象分類マスタ名: " & radTokskRank.Text _
                                       & ", コード：" & rtype.CD)
                         intRtn = m_clsTokskRank.FncDelete(rtype.CD, False, PO_ErrMsg)
-                        If intRtn <> FK01.RTN_OK Then
+                        If intRtn <> Com01Def.C_OK Then
                             Exit Try
                         End If
 
@@ -259,7 +259,7 @@ Partial Public Class FRM_M21_001
                                               & ", 対象分類マスタ名: " & radTokskRank.Text _
                                           & ", コード：" & rtype.CD)
                         intRtn = m_clsTokskRank.FncInsert(rtype, False, PO_ErrMsg)
-                        If intRtn <> FK01.RTN_OK Then
+                        If intRtn <> Com01Def.C_OK Then
                             Exit Try
                         End If
 
@@ -268,7 +268,7 @@ Partial Public Class FRM_M21_001
                                               & ", 対象分類マスタ名: " & radTokskRank.Text _
                                           & ", コード：" & rtype.CD)
                         intRtn = m_clsTokskRank.FncUpdate(rtype, False, PO_ErrMsg)
-                        If intRtn <> FK01.RTN_OK Then
+                        If intRtn <> Com01Def.C_OK Then
                             Exit Try
                         End If
 
@@ -278,7 +278,7 @@ Partial Public Class FRM_M21_001
             m_clsTokskRank.m_Com01.Commit()
             blnBeginTran = False
 
-            TokskRankWriteList = FK01.RTN_OK
+            TokskRankWriteList = Com01Def.C_OK
 
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
@@ -286,7 +286,7 @@ Partial Public Class FRM_M21_001
         Finally
             ' Same rule as in KeijouWriteList: any exit before the commit rolls back every row
             ' written in this batch.
-            If TokskRankWriteList <> FK01.RTN_OK And blnBeginTran = True Then
+            If TokskRankWriteList <> Com01Def.C_OK And blnBeginTran = True Then
                 m_clsTokskRank.m_Com01.RollBack()
                 blnBeginTran = False
             End If
@@ -312,8 +312,8 @@ Partial Public Class FRM_M21_001
         Try
             ' Preset so that an exception here, or an m_curTaisyo with no matching case, reaches
             ' RunWorkerCompleted as RTN_INTERNAL_ERR.
-            e.Result = FK01.RTN_INTERNAL_ERR
-            intRtn = FK01.RTN_INTERNAL_ERR
+            e.Result = Com01Def.FUNCTION_UNDEF_ERR_CODE
+            intRtn = Com01Def.FUNCTION_UNDEF_ERR_CODE
 
             Select Case m_curTaisyo
                 Case enmTaisyo.TkBnr
@@ -388,7 +388,7 @@ Partial Public Class FRM_M21_001
 
             ' Only RTN_INTERNAL_ERR leads to the top screen. Any other result, including other
             ' failure codes, reloads the grid for the current target.
-            If CInt(e.Result) = FK01.RTN_INTERNAL_ERR Then
+            If CInt(e.Result) = Com01Def.FUNCTION_UNDEF_ERR_CODE Then
                 FK01.FK01_FncToTopGamenEx(Me.Handle, strMsg)
             Else
                 FncShowItiran(m_curTaisyo)

@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On
 
 ''' <summary>
-''' Warehouse master access. Every statement is limited to CompanyContext.gstrKaiCd.
+''' Warehouse master access. Every statement is limited to FK01.gstrKaiCd.
 ''' </summary>
 Public Class CLS_M50_Souko
 
@@ -40,7 +40,7 @@ Public Class CLS_M50_Souko
         Dim UpdatedDate As String
         Dim INPMAN As String
         Dim CNTER As Integer
-        'UPDATE時のみ指定。変更した項目のMasterDefs.defKousin.Updを設定してください
+        'UPDATE時のみ指定。変更した項目のMstDef.defKousin.Updを設定してください
         Dim KousinSiji As MstDef.defKousin
         Public Sub Initialize()
             Code = ""
@@ -443,7 +443,7 @@ INCH_END:
             End If
             ' Every read is limited to the current company. This condition has no trailing AND
             ' because it closes the WHERE clause.
-            strSQL = strSQL & " SO.KAISYA_CD = '" & EscapeSql(CompanyContext.gstrKaiCd) & "' "
+            strSQL = strSQL & " SO.KAISYA_CD = '" & EscapeSql(FK01.gstrKaiCd) & "' "
             ' 1 sorts by code descending. 2 sorts by HINDO descending, with code ascending as a
             ' tie-break. 0 and any other value sort by code ascending.
             Select Case .Junjo
@@ -579,7 +579,7 @@ INCH_END:
             strSQL &= " INPMAN, "
             strSQL &= " CNTER "
             strSQL &= ") VALUES ("
-            strSQL &= "'" & EscapeSql(CompanyContext.gstrKaiCd) & "', "
+            strSQL &= "'" & EscapeSql(FK01.gstrKaiCd) & "', "
             strSQL &= "'" & EscapeSql(PI_AddStruct.Code) & "', "
             ' Text columns get the N prefix so that non-ASCII characters are kept. Code columns
             ' are sent without it.
@@ -601,12 +601,12 @@ INCH_END:
             If PI_AddStruct.RegisteredDate <> "" Then
                 strSQL &= "'" & EscapeSql(PI_AddStruct.RegisteredDate) & "', "
             Else
-                strSQL &= "'" & CompanyContext.gcnnMain.GetSvrTime(False) & "', "
+                strSQL &= "'" & FK01.gcnnMain.GetSvrTime(False) & "', "
             End If
             If PI_AddStruct.UpdatedDate <> "" Then
                 strSQL &= "'" & EscapeSql(PI_AddStruct.UpdatedDate) & "', "
             Else
-                strSQL &= "'" & CompanyContext.gcnnMain.GetSvrTime(False) & "', "
+                strSQL &= "'" & FK01.gcnnMain.GetSvrTime(False) & "', "
             End If
             strSQL &= "'" & EscapeSql(PI_AddStruct.INPMAN) & "', "
             ' A new row always starts with counter 0, whatever CNTER the struct holds.
@@ -718,7 +718,7 @@ INCH_END:
             If PI_UpdStruct.UpdatedDate <> "" Then
                 strSQL &= " MNT_YMD = '" & EscapeSql(PI_UpdStruct.UpdatedDate) & "', "
             Else
-                strSQL &= " MNT_YMD = '" & CompanyContext.gcnnMain.GetSvrTime(False) & "', "
+                strSQL &= " MNT_YMD = '" & FK01.gcnnMain.GetSvrTime(False) & "', "
             End If
             strSQL &= " INPMAN = '" & EscapeSql(PI_UpdStruct.INPMAN) & "', "
             ' Raising CNTER here is what makes the counter check work. A client that loaded CNTER
@@ -727,7 +727,7 @@ INCH_END:
             strSQL &= " CNTER = (CNTER + 1) "
             strSQL &= "WHERE "
             strSQL &= " SOUKO_CD = '" & EscapeSql(PI_UpdStruct.Code) & "' AND "
-            strSQL &= " KAISYA_CD = '" & EscapeSql(CompanyContext.gstrKaiCd) & "' "
+            strSQL &= " KAISYA_CD = '" & EscapeSql(FK01.gstrKaiCd) & "' "
 
             OutParam = Database.RunSql(strSQL, intReckCounter)
             '排他ロックエラー
@@ -818,7 +818,7 @@ INCH_END:
             strSQL = "DELETE FROM M50_SOUKO "
             strSQL &= "WHERE "
             strSQL &= " SOUKO_CD = '" & EscapeSql(PI_Cd) & "' AND "
-            strSQL &= " KAISYA_CD = '" & EscapeSql(CompanyContext.gstrKaiCd) & "' "
+            strSQL &= " KAISYA_CD = '" & EscapeSql(FK01.gstrKaiCd) & "' "
             ' The affected row count is not read. The lock above has already confirmed that the
             ' row exists.
             OutParam = Database.RunSql(strSQL, 0)
@@ -888,7 +888,7 @@ INCH_END:
             strSQL = "SELECT CNTER FROM M50_SOUKO WITH (UPDLOCK) "
             strSQL &= "WHERE "
             strSQL &= " SOUKO_CD = '" & EscapeSql(PI_Cd) & "' AND "
-            strSQL &= " KAISYA_CD = '" & EscapeSql(CompanyContext.gstrKaiCd) & "' "
+            strSQL &= " KAISYA_CD = '" & EscapeSql(FK01.gstrKaiCd) & "' "
             ds = New DataSet
             OutParam = Database.ExecuteAdapter(strSQL, ds, "")
 
@@ -1045,7 +1045,7 @@ INCH_END:
                 ' Ok means at least one row uses the code, and Inv means none do. Any other result
                 ' is treated as a failed check.
                 strSQL = "SELECT " & strCd & " FROM " & strTblNm & " WHERE " & strCd & " = '" & EscapeSql(PI_DelCd) & "' "
-                strSQL = strSQL & " AND KAISYA_CD = '" & EscapeSql(CompanyContext.gstrKaiCd) & "' "
+                strSQL = strSQL & " AND KAISYA_CD = '" & EscapeSql(FK01.gstrKaiCd) & "' "
                 ds = New DataSet
                 OutParam = Database.ExecuteAdapter(strSQL, ds, "")
                 '存在
@@ -1119,7 +1119,7 @@ INCH_END:
                 ' with no stock records for a table skips that table without error.
                 strSQL = "SELECT " & strCd & " FROM " & strTbl & " WITH (UPDLOCK) WHERE "
                 strSQL = strSQL & " " & strCd & " = '" & EscapeSql(PI_DelCd) & "' AND "
-                strSQL = strSQL & " KAISYA_CD = '" & EscapeSql(CompanyContext.gstrKaiCd) & "' "
+                strSQL = strSQL & " KAISYA_CD = '" & EscapeSql(FK01.gstrKaiCd) & "' "
                 ' The DataSet from the previous pass is disposed before it is replaced.
                 If Not ds Is Nothing Then
                     ds.Dispose()
@@ -1131,7 +1131,7 @@ INCH_END:
                     strSQL = ""
                     strSQL = "DELETE FROM " & strTbl & " WHERE "
                     strSQL = strSQL & " " & strCd & " = '" & EscapeSql(PI_DelCd) & "' AND "
-                    strSQL = strSQL & " KAISYA_CD = '" & EscapeSql(CompanyContext.gstrKaiCd) & "' "
+                    strSQL = strSQL & " KAISYA_CD = '" & EscapeSql(FK01.gstrKaiCd) & "' "
 
                     OutParam = Database.RunSql(strSQL, 0)
                     If OutParam < 0 Then

@@ -34,7 +34,7 @@ Public Class FRM_M50_004
 
             ' Both conditions are evaluated. The stored path is restored only when the read
             ' returns 0 and the value is not empty.
-            If Com05.Com05_IniGet(CompanyContext.gstrMyPgIniFullPath, Me.Name, "FilePath", strPath) = 0 And strPath <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "FilePath", strPath) = 0 And strPath <> "" Then
                 txtFilePath.Text = strPath
             Else
                 txtFilePath.Text = ""
@@ -99,7 +99,7 @@ Public Class FRM_M50_004
     Private Sub FRM_50_004_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
         '入力内容をiniファイルに保存
-        Com05.Com05_IniSet(CompanyContext.gstrMyPgIniFullPath, Me.Name, "FilePath", txtFilePath.Text)
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "FilePath", txtFilePath.Text)
 
         ' Each Dispose is wrapped in its own Try so that a failure on one still lets the other
         ' run.
@@ -244,7 +244,7 @@ Public Class FRM_M50_004
         Else
             ' When the field has no folder part, the browser starts in the program's temp
             ' directory.
-            ofd.InitialDirectory = CompanyContext.gstrMyTmpDirNm
+            ofd.InitialDirectory = FK01.gstrMyTmpDirNm
         End If
 
         ofd.Filter = "テキストファイル(*.txt)|*.txt|すべてのファイル(*.*)|*.*"

@@ -8,8 +8,8 @@ Module MDL_M50_Main
     Public Const C_MSGBOX_TITLE As String = "倉庫登録"
     Public Const C_PG_ID = "M50"
 
-    Public m_listSoukoKbn As List(Of MasterDefs.gtypValList) = New List(Of MasterDefs.gtypValList)
-    Public m_listSiyoKbn As List(Of MasterDefs.gtypValList) = New List(Of MasterDefs.gtypValList)
+    Public m_listSoukoKbn As List(Of MstDef.gtypValList) = New List(Of MstDef.gtypValList)
+    Public m_listSiyoKbn As List(Of MstDef.gtypValList) = New List(Of MstDef.gtypValList)
     Private m_mutex As Threading.Mutex
 
     Public m_clsHin As CLS_M52_Hin
@@ -75,17 +75,17 @@ Module MDL_M50_Main
                 Application.SetCompatibleTextRenderingDefault(False)
 
                 '個別共通域、個別データアクセス層などのプロジェクトから参照するため設定
-                CompanyContext.gstrPgID = C_PG_ID
+                FK01.gstrPgID = C_PG_ID
 
                 '初期処理
-                If CompanyContext.FK01_Initialize(True, strErrMsg) <> 0 Then
+                If FK01.FK01_Initialize(True, strErrMsg) <> 0 Then
                     ' Leaving here still runs the Finally, which shows strErrMsg and releases the
                     ' mutex.
                     Exit Sub
                 End If
 
                 '操作ログ
-                Call CompanyContext.FK01_WriteOpeLog("起動", "")
+                Call FK01.FK01_WriteOpeLog("起動", "")
 
                 'メニュー画面の生成
                 frmMenu = New FRM_M50_001
@@ -100,7 +100,7 @@ Module MDL_M50_Main
                 End If
 
                 '終了処理
-                CompanyContext.FK01_Finalize()
+                FK01.FK01_Finalize()
 
             End If
 

@@ -2038,16 +2038,16 @@ ExitRoutine:
                     If .Cells(M_RowIdx, enmCol.TrkYmd).Text = "" Then
 
                         If Not CBool(.Cells(M_RowIdx, enmCol.DelBtn).Value) Then
-                            M_SaveData.KousinSiji = MasterDefs.defKousin.Add
+                            M_SaveData.KousinSiji = MstDef.defKousin.Add
 
                         End If
 
                     Else
                         If CBool(.Cells(M_RowIdx, enmCol.DelBtn).Value) Then
-                            M_SaveData.KousinSiji = MasterDefs.defKousin.Del
+                            M_SaveData.KousinSiji = MstDef.defKousin.Del
 
                         ElseIf CInt(.Cells(M_RowIdx, enmCol.HenkoFlg).Value) = 1 Then
-                            M_SaveData.KousinSiji = MasterDefs.defKousin.Upd
+                            M_SaveData.KousinSiji = MstDef.defKousin.Upd
 
                         Else
                             'update対象なし
@@ -2070,7 +2070,7 @@ ExitRoutine:
 
                         ' Counts, weights and INPMAN are filled only for Add and Upd. A Del
                         ' carries the warehouse, the code, the four dimensions and CNTER.
-                        If M_SaveData.KousinSiji = MasterDefs.defKousin.Add Or M_SaveData.KousinSiji = MasterDefs.defKousin.Upd Then
+                        If M_SaveData.KousinSiji = MstDef.defKousin.Add Or M_SaveData.KousinSiji = MstDef.defKousin.Upd Then
                             M_SaveData.SAITEI_ZAI_SUR = .Cells(M_RowIdx, enmCol.Saitei_Insu).Value
                             M_SaveData.TEKISEI_ZAI_SUR = .Cells(M_RowIdx, enmCol.Tekisei_Insu).Value
                             M_SaveData.SAIDAI_ZAI_SUR = .Cells(M_RowIdx, enmCol.Saidai_Insu).Value
@@ -2155,20 +2155,20 @@ ExitRoutine:
                 M_KousinData = PI_WriteData(M_IdxCnt)
                 ' 一覧データ更新
                 Select Case M_KousinData.KousinSiji
-                    Case MasterDefs.defKousin.Del
+                    Case MstDef.defKousin.Del
                         If m_clsHin.FncDeleteSoukoHin(M_KousinData, False, PO_ErrMsg) <> 0 Then
                             Exit Try
 
                         End If
 
-                    Case MasterDefs.defKousin.Add
+                    Case MstDef.defKousin.Add
 
                         If m_clsHin.FncInsertSoukoHin(M_KousinData, False, PO_ErrMsg) <> 0 Then
                             Exit Try
 
                         End If
 
-                    Case MasterDefs.defKousin.Upd
+                    Case MstDef.defKousin.Upd
                         If m_clsHin.FncUpdateSoukoHin(M_KousinData, False, PO_ErrMsg, True, 0, 0) <> 0 Then
                             Exit Try
                         End If
@@ -2405,7 +2405,7 @@ ExitRoutine:
                             ' codes already found are kept in WORK2. A code that fails the lookup
                             ' stops the import, so it is never cached.
                             If WORK2.IndexOf(M_SoukoHin.SOUKO_CD.Trim()) = -1 Then
-                                Select Case m_clsSouko.GetOneSouko(M_SoukoHin.SOUKO_CD, M_SoukoData, PO_ErrMsg, MasterDefs.defFindSiyoKbn.All)
+                                Select Case m_clsSouko.GetOneSouko(M_SoukoHin.SOUKO_CD, M_SoukoData, PO_ErrMsg, MstDef.defFindSiyoKbn.All)
                                     Case 0
                                         WORK2.Add(M_SoukoHin.SOUKO_CD)
 
@@ -2435,7 +2435,7 @@ ExitRoutine:
                             End If
                             ' Same once-per-import cache for product codes, kept in WORK.
                             If WORK.IndexOf(M_SoukoHin.HIN_CD.Trim()) = -1 Then
-                                Select Case m_clsHin.GetOneHin(M_SoukoHin.HIN_CD, M_HinData, PO_ErrMsg, MasterDefs.defFindSiyoKbn.All)
+                                Select Case m_clsHin.GetOneHin(M_SoukoHin.HIN_CD, M_HinData, PO_ErrMsg, MstDef.defFindSiyoKbn.All)
 
                                     Case 0
                                         ' この商品コードはチェックの必要がないとマーク

@@ -401,6 +401,7 @@ namespace FarPoint.Win.Spread
     }
 
     /// <summary>Filter bar settings (kept; the stand-in shows no filter bar).</summary>
+    [Serializable]
     public class FilterBar
     {
         internal FilterBar() { }
@@ -475,7 +476,7 @@ namespace FarPoint.Win.Spread
         [NonSerialized] private FooterArea footerArea;
         [NonSerialized] private bool initializing;
 
-        public SheetView() { RowCount = 3; ColumnCount = 3; }
+        public SheetView() { RowCount = 500; ColumnCount = 26; }
         public SheetView(string name) : this() { SheetName = name; }
 
         internal DataArea DataArea => dataArea ?? (dataArea = new DataArea(this));
@@ -593,6 +594,7 @@ namespace FarPoint.Win.Spread
         public void Reset()
         {
             var keepOwner = owner;
+            if (dataSource != null) Bind(null);
             var fresh = new SheetView();
             CopyFieldsFrom(fresh);
             owner = keepOwner;
@@ -603,8 +605,10 @@ namespace FarPoint.Win.Spread
         public void EndInit() { initializing = false; Changed(true); }
 
         // ---- active cell and selection
-        public int ActiveRowIndex { get { return activeRow; } set { SetActiveCell(value, activeColumn); } }
-        public int ActiveColumnIndex { get { return activeColumn; } set { SetActiveCell(activeRow, value); } }
+        /// <summary>Row of the active cell; -1 while the sheet has no rows.</summary>
+        public int ActiveRowIndex { get { return RowCount == 0 ? -1 : activeRow; } set { SetActiveCell(value, activeColumn); } }
+        /// <summary>Column of the active cell; -1 while the sheet has no columns.</summary>
+        public int ActiveColumnIndex { get { return ColumnCount == 0 ? -1 : activeColumn; } set { SetActiveCell(activeRow, value); } }
         public Cell ActiveCell => RowCount == 0 || ColumnCount == 0 ? null : new Cell(DataArea, activeRow, activeColumn);
 
         public void SetActiveCell(int row, int column) => SetActiveCell(row, column, true);
@@ -763,7 +767,7 @@ namespace FarPoint.Win.Spread
         }
 
         /// <summary>Orders the rows (byRows = True) or columns of a block by the given keys.</summary>
-        public void SortRange(int row, int column, int rowCount, int columnCount, bool byRows, SortInfo[] sortInfo)
+        public void SortRange(int row, int column, int rowCount, int columnCount, bool byRows, params SortInfo[] sortInfo)
         {
             if (sortInfo == null || sortInfo.Length == 0) return;
             if (!byRows) return;  // column sorting is not asked for by any caller

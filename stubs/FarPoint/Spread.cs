@@ -54,7 +54,6 @@ namespace FarPoint.Win.Spread
         }
         public void Remove(SheetView sheet) { int i = items.IndexOf(sheet); if (i >= 0) RemoveAt(i); }
         public void Clear() { foreach (var s in items) s.owner = null; items.Clear(); owner.SheetsChanged(); }
-        public int Count2 => items.Count;
         public IEnumerator<SheetView> GetEnumerator() => items.GetEnumerator();
         IEnumerator IEnumerable.GetEnumerator() => items.GetEnumerator();
     }
@@ -260,24 +259,41 @@ namespace FarPoint.Win.Spread
             public List<int[]> HeaderRows = new List<int[]>();  // {headerRow, y, h}
             public List<int[]> HeaderCols = new List<int[]>();  // {headerCol, x, w}
             public Rectangle ScrollRect;                       // region of scrolling rows x scrolling columns
-            public int FrozenCols, FrozenRows, TrailRows;
+            public int FrozenCols, FrozenRows, TrailRows, TrailStart;
         }
         private Geometry geo;
 
         private bool ShowTabs =>
             tabStripPolicy == TabStripPolicy.Always || (tabStripPolicy == TabStripPolicy.AsNeeded && sheets.Count(s => s.Visible) > 1);
 
+        private bool layoutDirty = true;
+
+        /// <summary>Sizes or rows/columns changed: geometry and scroll bars are worked out again before the next use.</summary>
         internal void LayoutChanged()
         {
             geo = null;
-            if (!updatingBars) UpdateScrollBars();
+            layoutDirty = true;
             Invalidate();
+        }
+
+        private void EnsureLayout()
+        {
+            if (!layoutDirty || updatingBars) return;
+            layoutDirty = false;
+            UpdateScrollBars();
         }
 
         protected override void OnResize(EventArgs e) { base.OnResize(e); LayoutChanged(); }
         protected override void OnFontChanged(EventArgs e) { base.OnFontChanged(e); LayoutChanged(); }
 
-        private Geometry Geo => geo ?? (geo = Compute());
+        private Geometry Geo
+        {
+            get
+            {
+                EnsureLayout();
+                return geo ?? (geo = Compute());
+            }
+        }
 
         private Geometry Compute()
         {
@@ -326,6 +342,7 @@ namespace FarPoint.Win.Spread
             for (int r = 0; r < g.FrozenRows; r++) if (d.RowVisible(r)) { int h = d.RowHeight(r); g.Rows.Add(new[] { r, y, h }); y += h; }
             g.FrozenH = y - g.Y0;
             int trailStart = s.RowCount - g.TrailRows;
+            g.TrailStart = trailStart;
             int trailH = 0;
             for (int r = trailStart; r < s.RowCount; r++) if (d.RowVisible(r)) trailH += d.RowHeight(r);
             g.TrailH = trailH;
@@ -402,6 +419,7 @@ namespace FarPoint.Win.Spread
             var g = Geo;   // clamps
             if (s.topRow == old) return;
             if (vBar.Visible && s.topRow >= vBar.Minimum && s.topRow <= vBar.Maximum) vBar.Value = s.topRow;
+            if (!vBar.Visible && vPolicy == ScrollBarPolicy.AsNeeded) LayoutChanged();
             PlaceEditor();
             Invalidate();
             TopChange?.Invoke(this, new TopChangeEventArgs(old, s.topRow));
@@ -415,6 +433,7 @@ namespace FarPoint.Win.Spread
             var g = Geo;
             if (s.leftColumn == old) return;
             if (hBar.Visible && s.leftColumn >= hBar.Minimum && s.leftColumn <= hBar.Maximum) hBar.Value = s.leftColumn;
+            if (!hBar.Visible && hPolicy == ScrollBarPolicy.AsNeeded) LayoutChanged();
             PlaceEditor();
             Invalidate();
             LeftChange?.Invoke(this, new LeftChangeEventArgs(old, s.leftColumn));
@@ -581,7 +600,7 @@ namespace FarPoint.Win.Spread
             {
                 foreach (var c in g.Cols)
                 {
-                    if (Math.Abs(p.X - (c[1] + c[2])) <= 2 && s.DataArea.ColumnList[c[0]].Resizable != false && (s.defaultColumn.Resizable ?? true | s.DataArea.ColumnList[c[0]].Resizable == true))
+                    if (Math.Abs(p.X - (c[1] + c[2])) <= 2 && (s.columns[c[0]].Resizable ?? s.defaultColumn.Resizable ?? true))
                     { col = c[0]; return HitKind.ColumnResize; }
                     if (p.X >= c[1] && p.X < c[1] + c[2]) col = c[0];
                 }
@@ -754,7 +773,7 @@ namespace FarPoint.Win.Spread
             int right = col < g.FrozenCols ? g.X0 + g.FrozenW : g.Cells.Right;
             int top, bottom;
             if (row < g.FrozenRows) { top = g.Y0; bottom = g.Y0 + g.FrozenH; }
-            else if (row >= (g.Rows.Count > 0 ? int.MaxValue : 0) || g.TrailH > 0 && g.Rows.Any(r => r[0] == row && r[1] >= g.ScrollRect.Bottom)) { top = g.ScrollRect.Bottom; bottom = g.Cells.Bottom; }
+            else if (g.TrailRows > 0 && row >= g.TrailStart) { top = g.ScrollRect.Bottom; bottom = g.Cells.Bottom; }
             else { top = g.Y0 + g.FrozenH; bottom = g.ScrollRect.Bottom; }
             return Rectangle.FromLTRB(left, top, right, bottom);
         }
@@ -1037,7 +1056,7 @@ namespace FarPoint.Win.Spread
             if (args.Cancel || ActiveSheet != s) return;
             if (kind == HitKind.ColumnHeader)
             {
-                if (e.Button == MouseButtons.Left && col >= 0 && col < s.ColumnCount && s.columns[col].AllowAutoSort && row == s.headerRows.Count - 1 - 0 + 0 - 0 || (e.Button == MouseButtons.Left && col >= 0 && col < s.ColumnCount && s.columns[col].AllowAutoSort))
+                if (e.Button == MouseButtons.Left && col >= 0 && col < s.ColumnCount && s.columns[col].AllowAutoSort)
                 {
                     EndEdit(true);
                     bool asc = s.columns[col].SortAscending != true;

@@ -119,7 +119,8 @@ namespace GrapeCity.Win.Editors
                     {
                         Control from = target as Control ?? source;
                         Form form = from.FindForm();
-                        if (form == null) return false;
+                        // A KeyDown handler may already have moved the focus on; it is not moved twice.
+                        if (form == null || !from.ContainsFocus) return false;
                         form.SelectNextControl(from, action == "NextControl", true, true, true);
                         return true;
                     }

@@ -17,6 +17,10 @@ public static class PgConfig
     public static string Host = Environment.GetEnvironmentVariable("MITERIO_PG_HOST") ?? "127.0.0.1";
     public static int Port = int.TryParse(Environment.GetEnvironmentVariable("MITERIO_PG_PORT"), out var p) ? p : 54329;
     public static string User = Environment.GetEnvironmentVariable("MITERIO_PG_USER") ?? "postgres";
+    /// <summary>Lock wait before error 1222 when the client set no LOCK_TIMEOUT. SQL Server waits without end, but then
+    /// SqlClient's command timeout (30 s) ends the wait, and Mono's SqlClient breaks the connection on a timeout: so the
+    /// stand-in gives up first. 0 = wait without end. $MITERIO_SQL_LOCK_TIMEOUT_MS (20000).</summary>
+    public static int DefaultLockTimeoutMs = int.TryParse(Environment.GetEnvironmentVariable("MITERIO_SQL_LOCK_TIMEOUT_MS"), out var lt) ? lt : 20000;
 
     /// <summary>PostgreSQL database of a SQL Server database name (master = postgres).</summary>
     public static string DbName(string sqlServerDb)
@@ -31,6 +35,7 @@ public static class PgConfig
         {
             Host = Host, Port = Port, Username = User, Database = pgDb,
             SearchPath = "public,mssql,pg_catalog", CommandTimeout = 0, IncludeErrorDetail = true,
+            Options = "-c lock_timeout=" + DefaultLockTimeoutMs,
             Timezone = LocalZone(), Enlist = false, MaxAutoPrepare = 0, ApplicationName = "sqlserver-standin"
         };
         return b.ConnectionString;
@@ -49,14 +54,14 @@ public sealed class SchemaCache : ISchema
     readonly Dictionary<string, Dictionary<string, char>> _cols = new();
     readonly Dictionary<string, List<string>> _order = new();
     readonly Dictionary<string, string> _spell = new();
-    readonly Dictionary<string, WireType> _special = new();   // "table.column" of bit / tinyint columns
+    readonly Dictionary<(uint, int), WireType> _special = new();   // (table oid, column number) of bit / tinyint columns
     public bool HasSpecial => _special.Count > 0;
-    public bool Special(string table, string column, out WireType t) => _special.TryGetValue(table + "." + column, out t);
+    public bool Special(uint tableOid, int attnum, out WireType t) => _special.TryGetValue((tableOid, attnum), out t);
 
     public static SchemaCache Load(NpgsqlConnection conn)
     {
         var sc = new SchemaCache();
-        using (var cmd = new NpgsqlCommand(@"SELECT c.relname::text, a.attname::text, t.typcategory::text, coalesce(n.name, ''), t.typname::text
+        using (var cmd = new NpgsqlCommand(@"SELECT c.relname::text, a.attname::text, t.typcategory::text, coalesce(n.name, ''), t.typname::text, c.oid::int8, a.attnum::int
             FROM pg_attribute a JOIN pg_class c ON c.oid = a.attrelid JOIN pg_namespace s ON s.oid = c.relnamespace
             JOIN pg_type t ON t.oid = a.atttypid LEFT JOIN mssql.names n ON n.tbl = c.relname::text AND n.col = a.attname::text
             WHERE s.nspname = 'public' AND c.relkind IN ('r', 'p', 'v') AND a.attnum > 0 AND NOT a.attisdropped
@@ -66,8 +71,9 @@ public sealed class SchemaCache : ISchema
             while (rd.Read())
             {
                 string tbl = rd.GetString(0), col = rd.GetString(1), cat = rd.GetString(2), name = rd.GetString(3), typ = rd.GetString(4);
-                if (typ == "bit") sc._special[tbl + "." + col] = WireType.Bit;
-                if (typ == "tinyint") sc._special[tbl + "." + col] = WireType.TinyInt;
+                var key = ((uint)rd.GetInt64(5), rd.GetInt32(6));
+                if (typ == "bit") sc._special[key] = WireType.Bit;
+                if (typ == "tinyint") sc._special[key] = WireType.TinyInt;
                 if (!sc._cols.TryGetValue(tbl, out var d)) { d = new Dictionary<string, char>(); sc._cols[tbl] = d; sc._order[tbl] = new List<string>(); }
                 d[col] = cat switch { "N" => 'n', "S" => 's', "D" => 'd', "B" => 'n', "U" => 'b', _ => 'o' };
                 sc._order[tbl].Add(col);
@@ -217,7 +223,7 @@ public sealed class PgSession : IDisposable
     {
         if (!keepTransaction && TranCount > 0) { try { Plain("ROLLBACK"); } catch { } TranCount = 0; _savepoints.Clear(); }
         NoCount = false;
-        try { Plain("SET lock_timeout = 0"); } catch { }
+        try { Plain("SET lock_timeout = " + PgConfig.DefaultLockTimeoutMs); } catch { }
     }
 
     // ------------------------------------------------------------------ transactions
@@ -269,13 +275,19 @@ public sealed class PgSession : IDisposable
     /// <summary>Translates and runs a batch; stops at the first error (reported to the sink).</summary>
     public void ExecuteBatch(string tsql, IDictionary<string, Node> args, IResultSink sink)
     {
-        List<Stmt> stmts;
-        try { stmts = new Translator(Schema).TranslateBatch(tsql, args); }
+        List<List<Node>> stmts;
+        try { stmts = Translator.SplitBatch(tsql, args); }
         catch (SqlError e) { sink.Error(e); return; }
-        foreach (var st in stmts)
+        foreach (var tokens in stmts)
         {
             if (Cancelled()) return;
-            try { Run(st, sink); }
+            try
+            {
+                // translated one by one, so that a table created earlier in the batch is known
+                var st = new Translator(Schema).Translate(tokens);
+                Run(st, sink);
+                if (st.Kind != StmtKind.Sql) sink.StatementDone(0, -1);
+            }
             catch (SqlError e) { sink.Error(e); return; }
             catch (PostgresException e) { sink.Error(MapError(e)); return; }
             catch (NpgsqlException e) when (e.InnerException is TimeoutException || e.InnerException is OperationCanceledException)
@@ -348,6 +360,7 @@ public sealed class PgSession : IDisposable
 
     void RunSql(Stmt st, IResultSink sink)
     {
+        var schema = (SchemaCache)Schema;
         using var cmd = new NpgsqlCommand(st.Sql, _conn) { CommandTimeout = 0 };
         lock (_runLock) _running = cmd;
         try
@@ -358,7 +371,7 @@ public sealed class PgSession : IDisposable
             {
                 if (rd.FieldCount > 0)
                 {
-                    var (cols, rows) = ReadResult(rd, st);
+                    var (cols, rows) = ReadResult(rd, st, schema);
                     sink.ResultSet(cols, rows);
                     sink.StatementDone(0xC1, NoCount ? -1 : rows.Count);
                     hadSet = true;
@@ -380,7 +393,7 @@ public sealed class PgSession : IDisposable
 
     // ------------------------------------------------------------------ results
 
-    (List<ResultColumn>, List<object[]>) ReadResult(NpgsqlDataReader rd, Stmt st)
+    (List<ResultColumn>, List<object[]>) ReadResult(NpgsqlDataReader rd, Stmt st, SchemaCache schema)
     {
         int n = rd.FieldCount;
         var types = new string[n];
@@ -393,7 +406,6 @@ public sealed class PgSession : IDisposable
             rows.Add(row);
         }
         var cols = new List<ResultColumn>(n);
-        var schema = (SchemaCache)Schema;
         System.Collections.ObjectModel.ReadOnlyCollection<Npgsql.Schema.NpgsqlDbColumn> meta = null;
         for (int i = 0; i < n; i++)
         {
@@ -404,7 +416,7 @@ public sealed class PgSession : IDisposable
             {
                 meta ??= rd.GetColumnSchema();
                 var m = meta[i];
-                if (m.BaseTableName != null && m.BaseColumnName != null && schema.Special(m.BaseTableName, m.BaseColumnName, out var wt)) c.Type = wt;
+                if (m.TableOID != 0 && m.ColumnAttributeNumber is short att && schema.Special(m.TableOID, att, out var wt)) c.Type = wt;
             }
             cols.Add(c);
         }

@@ -18,7 +18,7 @@ sealed class TokenSink : IResultSink
     int _lastDone = -1;
     public bool HadError;
 
-    public TokenSink(TdsSession s, bool rpc) { _s = s; _rpc = rpc; }
+    public TokenSink(TdsSession s, bool rpc) { _s = s; _rpc = rpc; W.Tds72 = s.Tds72; }
 
     public void ResultSet(List<ResultColumn> cols, List<object[]> rows)
     {
@@ -34,7 +34,8 @@ sealed class TokenSink : IResultSink
     {
         W.U8(_rpc ? (byte)0xFF : (byte)0xFD);
         _lastDone = W.Length;
-        W.U16((ushort)(status | TokenWriter.DoneMore)); W.U16(curCmd); W.U64((ulong)Math.Max(0, count));
+        W.U16((ushort)(status | TokenWriter.DoneMore)); W.U16(curCmd);
+        if (W.Tds72) W.U64((ulong)Math.Max(0, count)); else W.U32((uint)Math.Max(0, count));
     }
 
     public void StatementDone(ushort curCmd, long count) =>
@@ -93,6 +94,7 @@ public sealed class TdsSession
     }
 
     bool Rpc72 => _tdsVersion >= 0x72000000;
+    public bool Tds72 => Rpc72;
 
     public byte[] NewTransaction()
     {
@@ -169,7 +171,7 @@ public sealed class TdsSession
             if (_attn)
             {
                 _attn = false;
-                var w = new TokenWriter();
+                var w = new TokenWriter { Tds72 = Tds72 };
                 w.Done(0xFD, TokenWriter.DoneAttn, 0, 0);
                 payload = w.ToArray();
             }
@@ -185,7 +187,7 @@ public sealed class TdsSession
             {
                 if (!_attn) return;
                 _attn = false;
-                var w = new TokenWriter();
+                var w = new TokenWriter { Tds72 = Tds72 };
                 w.Done(0xFD, TokenWriter.DoneAttn, 0, 0);
                 _tds.WriteMessage(PacketType.TabularResult, w.ToArray());
             }
@@ -273,7 +275,7 @@ public sealed class TdsSession
         _tdsVersion = Math.Min(ver, 0x74000004u);
         if (_tdsVersion < 0x70000000) _tdsVersion = 0x71000001;
         if (string.IsNullOrEmpty(database)) database = Environment.GetEnvironmentVariable("MITERIO_SQL_DEFAULTDB") ?? "master";
-        var w = new TokenWriter();
+        var w = new TokenWriter { Tds72 = Tds72 };
         try
         {
             _pg.Open(database);

@@ -118,6 +118,8 @@ public sealed class TdsReader
 public sealed class TokenWriter
 {
     readonly MemoryStream _ms = new();
+    /// <summary>TDS 7.2 or later: 4-byte user types and line numbers, 8-byte DONE counts.</summary>
+    public bool Tds72 = true;
     public byte[] ToArray() => _ms.ToArray();
     public int Length => (int)_ms.Length;
     public void PatchU16(int at, ushort v) => BinaryPrimitives.WriteUInt16LittleEndian(_ms.GetBuffer().AsSpan(at), v);
@@ -135,7 +137,7 @@ public sealed class TokenWriter
     /// <summary>Writes a token whose body is preceded by its USHORT length.</summary>
     public void LengthToken(byte token, Action<TokenWriter> body)
     {
-        var inner = new TokenWriter();
+        var inner = new TokenWriter { Tds72 = Tds72 };
         body(inner);
         var b = inner.ToArray();
         U8(token); U16((ushort)b.Length); Raw(b);
@@ -157,14 +159,16 @@ public sealed class TokenWriter
         {
             w.I32(number); w.U8(state); w.U8(severity);
             if (text.Length > 4000) text = text.Substring(0, 4000);
-            w.USVarChar(text); w.BVarChar(server); w.BVarChar(""); w.I32(line);
+            w.USVarChar(text); w.BVarChar(server); w.BVarChar("");
+            if (Tds72) w.I32(line); else w.U16((ushort)line);
         });
 
     public const ushort DoneMore = 0x01, DoneError = 0x02, DoneCount = 0x10, DoneAttn = 0x20;
 
     public void Done(byte token, ushort status, ushort curCmd, long count)
     {
-        U8(token); U16(status); U16(curCmd); U64((ulong)count);
+        U8(token); U16(status); U16(curCmd);
+        if (Tds72) U64((ulong)count); else U32((uint)count);
     }
 
     public void ReturnStatus(int v) { U8(0x79); I32(v); }
@@ -195,7 +199,7 @@ public static class RowEncoder
         w.U16((ushort)cols.Count);
         foreach (var c in cols)
         {
-            w.U32(0);            // user type
+            if (w.Tds72) w.U32(0); else w.U16(0);   // user type
             w.U16(0x0009);       // nullable, updateable unknown
             switch (c.Type)
             {

@@ -81,12 +81,18 @@ public sealed class Translator
 
     public List<Stmt> TranslateBatch(string sql, IDictionary<string, Node> args = null)
     {
-        var tree = Lexer.Nest(Lexer.Tokenize(sql, args));
         var result = new List<Stmt>();
-        foreach (var s in Split(tree))
+        foreach (var s in SplitBatch(sql, args))
             result.Add(TranslateStatement(s));
         return result;
     }
+
+    /// <summary>The statements of a batch, as token trees.</summary>
+    public static List<List<Node>> SplitBatch(string sql, IDictionary<string, Node> args = null) =>
+        Split(Lexer.Nest(Lexer.Tokenize(sql, args)));
+
+    /// <summary>Translates one statement of <see cref="SplitBatch"/>.</summary>
+    public Stmt Translate(List<Node> statement) => TranslateStatement(statement);
 
     /// <summary>Splits a batch at ';' and where a new statement begins without one.</summary>
     static List<List<Node>> Split(List<Node> tree)
@@ -329,7 +335,9 @@ public sealed class Translator
         {
             var last = blocks[^1];
             int ob = FindTop(last, 0, "ORDER");
-            if (ob >= 0) { orderTail = last.GetRange(ob, last.Count - ob); last.RemoveRange(ob, last.Count - ob); }
+            bool lastHasTop = last.Count > 2 && last[0].Is("SELECT") && (last[1].Is("TOP") || last.Count > 3 && last[2].Is("TOP"));
+            if (ob >= 0 && !lastHasTop) { orderTail = last.GetRange(ob, last.Count - ob); last.RemoveRange(ob, last.Count - ob); }
+            HarmonizeUnion(blocks);
         }
         var outp = new List<Node>();
         for (int b = 0; b < blocks.Count; b++)
@@ -343,6 +351,66 @@ public sealed class Translator
         }
         if (orderTail != null) outp.AddRange(orderTail);
         return outp;
+    }
+
+    /// <summary>Select-list items of a SELECT block: (start, end) index ranges.</summary>
+    static List<(int, int)> SelectItemRanges(List<Node> blk)
+    {
+        var r = new List<(int, int)>();
+        if (blk.Count == 0 || !blk[0].Is("SELECT")) return r;
+        int i = 1;
+        if (i < blk.Count && (blk[i].Is("DISTINCT") || blk[i].Is("ALL"))) i++;
+        if (i < blk.Count && blk[i].Is("TOP")) i += 2;
+        int end = FindTop(blk, i, "FROM", "INTO", "WHERE", "GROUP", "HAVING", "ORDER", "OPTION", "FOR");
+        if (end < 0) end = blk.Count;
+        int st = i;
+        for (int k = i; k <= end; k++)
+            if (k == end || blk[k].IsOp(",")) { r.Add((st, k)); st = k + 1; }
+        return r;
+    }
+
+    /// <summary>The expression part of a select item (without its alias).</summary>
+    static (int, int) ItemExpr(List<Node> blk, int st, int en)
+    {
+        int n = en - st;
+        if (n >= 3 && (blk[st].IsName || blk[st].Kind == TK.Str) && blk[st + 1].IsOp("=")) return (st + 2, en);
+        if (n >= 3 && blk[en - 2].Is("AS")) return (st, en - 2);
+        if (n >= 2 && blk[en - 1].IsName && !(blk[en - 1].Kind == TK.Word && Keywords.Contains(blk[en - 1].Text)) && !blk[en - 2].IsOp(".") && blk[en - 2].Kind != TK.Op) return (st, en - 1);
+        return (st, en);
+    }
+
+    /// <summary>UNION branches: SQL Server converts '' to 0 / 1900-01-01 and numbers to datetime where another branch has that type.</summary>
+    void HarmonizeUnion(List<List<Node>> blocks)
+    {
+        blocks = blocks.Select(b => b.Count == 1 && b[0].Kind == TK.Group && b[0].Items.Count > 0 && b[0].Items[0].Is("SELECT") && !b[0].Items.Exists(IsSetOp) ? b[0].Items : b).ToList();
+        var ranges = blocks.Select(SelectItemRanges).ToList();
+        int cols = ranges.Max(r => r.Count);
+        for (int c = 0; c < cols; c++)
+        {
+            var kinds = new char[blocks.Count];
+            for (int b = 0; b < blocks.Count; b++)
+            {
+                if (c >= ranges[b].Count) continue;
+                var (es, ee) = ItemExpr(blocks[b], ranges[b][c].Item1, ranges[b][c].Item2);
+                var e = blocks[b].GetRange(es, ee - es);
+                kinds[b] = e.Count == 1 && IsBlank(e[0]) ? 'z' : e.Count == 1 && e[0].Kind == TK.Num ? 'n' : e.Count == 1 && e[0].Kind == TK.Str ? 's' : ColumnRefKind(e);
+            }
+            bool hasN = kinds.Contains('n'), hasD = kinds.Contains('d');
+            if (!hasN && !hasD) continue;
+            for (int b = 0; b < blocks.Count; b++)
+            {
+                if (c >= ranges[b].Count) continue;
+                var (es, ee) = ItemExpr(blocks[b], ranges[b][c].Item1, ranges[b][c].Item2);
+                if (kinds[b] == 'z') blocks[b][es] = hasD ? Node.Str("1900-01-01") : Node.Num("0");
+                else if (kinds[b] == 'n' && hasD && ee - es >= 1)
+                {
+                    var e = blocks[b].GetRange(es, ee - es);
+                    var g = new List<Node> { Node.Raw("TIMESTAMP '1900-01-01' + "), Node.Group(e), Node.Raw("* INTERVAL '1 day'") };
+                    blocks[b].RemoveRange(es, ee - es);
+                    blocks[b].Insert(es, Node.Group(g));
+                }
+            }
+        }
     }
 
     static int FindTop(List<Node> s, int start, params string[] words)
@@ -384,7 +452,7 @@ public sealed class Translator
             if (i < blk.Count && blk[i].Kind == TK.Group) limit = blk[i].Items;
             else if (i < blk.Count) limit = new List<Node> { blk[i] };
             i++;
-            if (i < blk.Count && blk[i].Is("PERCENT")) i++;
+            if (i < blk.Count && blk[i].Is("PERCENT")) { i++; limit = null; }
             if (i + 1 < blk.Count && blk[i].Is("WITH") && blk[i + 1].Is("TIES")) i += 2;
         }
         int end = FindTop(blk, i, "FROM", "INTO", "WHERE", "GROUP", "HAVING", "ORDER", "OPTION", "FOR");
@@ -976,6 +1044,16 @@ public sealed class Translator
         if (item != null)
         {
             if (item.Value.Table == null) throw new SqlError(4405, 16, "View or function is not updatable because the modification affects multiple base tables.");
+            var other = OtherColumns(from, item.Value);
+            var setPart = s.GetRange(i, setEnd - i);
+            QualifyTargetColumns(setPart, item.Value.Table, item.Value.Ref, other);
+            s = s.GetRange(0, i).Concat(setPart).Concat(s.Skip(setEnd)).ToList();
+            fromAt = FindTop(s, i, "FROM"); whereAt = FindTop(s, i, "WHERE"); optAt = FindTop(s, i, "OPTION");
+            setEnd = new[] { fromAt, whereAt, optAt, s.Count }.Where(x => x >= 0).Min();
+            from = s.GetRange(fromAt + 1, (whereAt >= 0 ? whereAt : optAt >= 0 ? optAt : s.Count) - fromAt - 1);
+            where = whereAt >= 0 ? s.GetRange(whereAt + 1, (optAt >= 0 ? optAt : s.Count) - whereAt - 1) : null;
+            QualifyTargetColumns(from, item.Value.Table, item.Value.Ref, other);
+            if (where != null) QualifyTargetColumns(where, item.Value.Table, item.Value.Ref, other);
             o.Add(Node.Word(item.Value.Table)); o.Add(Node.Raw("AS __t"));
         }
         else o.AddRange(target);
@@ -1003,6 +1081,40 @@ public sealed class Translator
         }
         AppendFromWhere(o, "FROM", from, where, item);
         return o;
+    }
+
+    /// <summary>With the target repeated as __t, its unqualified columns would be ambiguous: qualify them with the FROM item.</summary>
+    void QualifyTargetColumns(List<Node> s, string table, string refName, HashSet<string> otherCols)
+    {
+        for (int i = 0; i < s.Count; i++)
+        {
+            var t = s[i];
+            if (t.Kind == TK.Group)
+            {
+                if (!(t.Items.Count > 0 && t.Items[0].Is("SELECT"))) QualifyTargetColumns(t.Items, table, refName, otherCols);
+                continue;
+            }
+            if (t.Kind != TK.Word || Keywords.Contains(t.Text)) continue;
+            if (i > 0 && (s[i - 1].IsOp(".") || s[i - 1].Is("AS"))) continue;
+            if (i + 1 < s.Count && (s[i + 1].IsOp(".") || s[i + 1].Kind == TK.Group)) continue;
+            string l = AsciiLower(t.Text);
+            if (_schema.ColumnKind(table, l) == '\0' || otherCols.Contains(l) || _aliases.ContainsKey(l)) continue;
+            s.Insert(i, Node.Op("."));
+            s.Insert(i, Node.Word(refName));
+            i += 2;
+        }
+    }
+
+    HashSet<string> OtherColumns(List<Node> from, (string Table, string Alias, string Ref) item)
+    {
+        var set = new HashSet<string>();
+        foreach (var it in FromItems(from))
+        {
+            if (it.Table == null || it == item) continue;
+            var cols = _schema.Columns(it.Table);
+            if (cols != null) set.UnionWith(cols);
+        }
+        return set;
     }
 
     void AppendFromWhere(List<Node> o, string fromWord, List<Node> from, List<Node> where, (string Table, string Alias, string Ref)? item)
@@ -1046,6 +1158,9 @@ public sealed class Translator
         if (item != null)
         {
             if (item.Value.Table == null) throw new SqlError(4405, 16, "View or function is not updatable because the modification affects multiple base tables.");
+            var other = OtherColumns(from, item.Value);
+            QualifyTargetColumns(from, item.Value.Table, item.Value.Ref, other);
+            if (where != null) QualifyTargetColumns(where, item.Value.Table, item.Value.Ref, other);
             o.Add(Node.Word(item.Value.Table)); o.Add(Node.Raw("AS __t"));
         }
         else

@@ -6,6 +6,7 @@
 #   MITERIO_SQL_PORT  TDS port on 127.0.0.1 (1433)      MITERIO_SQL_DB   database = UDL Initial Catalog (MiteRio)
 #   MITERIO_PG_DATA   cluster folder (/tmp/miterio-pg)   MITERIO_PG_PORT  PostgreSQL port on 127.0.0.1 (54329)
 #   MITERIO_SQL_BIN   where the stand-in is built (<repo>/out/SqlServer)
+#   MITERIO_SQL_LOCK_TIMEOUT_MS  lock wait before error 1222 unless SET LOCK_TIMEOUT (20000)
 set -euo pipefail
 HERE="$(cd "$(dirname "${BASH_SOURCE[0]}")" && pwd)"
 ROOT="$(cd "$HERE/../.." && pwd)"

@@ -1,0 +1,15 @@
+#!/usr/bin/env bash
+# Starts MiteRio's main menu: the SQL Server stand-in (with PostgreSQL) and, when no display is set, Xvfb.
+# Usage: bash start.sh [company staff terminal-id terminal-name]   (default: 0001 9999 T01 T01; staff 9999 = administrator)
+set -euo pipefail
+cd "$(dirname "$0")"
+[ -f out/Bin/FkHb_Menu.exe ] || bash build.sh
+bash stubs/SqlServer/start.sh
+export MONO_IOMAP=all
+args=("${@:-}")
+[ $# -ge 4 ] || args=(0001 9999 T01 T01)
+if [ -z "${DISPLAY:-}" ]; then
+  exec xvfb-run -a -s "-screen 0 1280x1024x24" mono out/Bin/FkHb_Menu.exe "${args[@]}"
+else
+  exec mono out/Bin/FkHb_Menu.exe "${args[@]}"
+fi
