@@ -1766,7 +1766,7 @@ Public Class LotLedgerForm
             End With
 
             '参照画面表示
-            If ShowSansyo(Me, "LotNo", typStyle, lst, PO_SelIdx, True) Then
+            If FK05.ShowSansyo(Me, "LotNo", typStyle, lst, PO_SelIdx, True) Then
                 Exit Try
             End If
 

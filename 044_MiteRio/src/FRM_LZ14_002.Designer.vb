@@ -1,0 +1,87 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class FRM_LZ14_002
+    Inherits System.Windows.Forms.Form
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    Private components As System.ComponentModel.IContainer
+
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Me.lblPrinter = New System.Windows.Forms.Label()
+        Me.cboPrinter = New MiteRio.Ctl_GcColorCombo(Me.components)
+        Me.btnOk = New System.Windows.Forms.Button()
+        Me.btnCancel = New System.Windows.Forms.Button()
+        Me.GcShortcut1 = New GrapeCity.Win.Editors.GcShortcut(Me.components)
+        CType(Me.cboPrinter, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'lblPrinter
+        '
+        Me.lblPrinter.Location = New System.Drawing.Point(12, 20)
+        Me.lblPrinter.Name = "lblPrinter"
+        Me.lblPrinter.Size = New System.Drawing.Size(90, 19)
+        Me.lblPrinter.TabIndex = 0
+        Me.lblPrinter.Text = "プリンタ"
+        Me.lblPrinter.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'cboPrinter
+        '
+        Me.cboPrinter.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboPrinter.Location = New System.Drawing.Point(106, 20)
+        Me.cboPrinter.Name = "cboPrinter"
+        Me.cboPrinter.Size = New System.Drawing.Size(480, 19)
+        Me.cboPrinter.TabIndex = 1
+        '
+        'btnOk
+        '
+        Me.btnOk.Location = New System.Drawing.Point(380, 60)
+        Me.btnOk.Name = "btnOk"
+        Me.btnOk.Size = New System.Drawing.Size(100, 27)
+        Me.btnOk.TabIndex = 2
+        Me.btnOk.Text = "OK(F5)"
+        '
+        'btnCancel
+        '
+        Me.btnCancel.Location = New System.Drawing.Point(486, 60)
+        Me.btnCancel.Name = "btnCancel"
+        Me.btnCancel.Size = New System.Drawing.Size(100, 27)
+        Me.btnCancel.TabIndex = 3
+        Me.btnCancel.Text = "ｷｬﾝｾﾙ(Esc)"
+        '
+        'FRM_LZ14_002
+        '
+        Me.ClientSize = New System.Drawing.Size(600, 100)
+        Me.Controls.Add(Me.lblPrinter)
+        Me.Controls.Add(Me.cboPrinter)
+        Me.Controls.Add(Me.btnOk)
+        Me.Controls.Add(Me.btnCancel)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.KeyPreview = True
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "FRM_LZ14_002"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.Text = "LOT台帳　詳細設定"
+        CType(Me.cboPrinter, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+
+    End Sub
+
+    Friend WithEvents lblPrinter As System.Windows.Forms.Label
+    Friend WithEvents cboPrinter As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents btnOk As System.Windows.Forms.Button
+    Friend WithEvents btnCancel As System.Windows.Forms.Button
+    Friend WithEvents GcShortcut1 As GrapeCity.Win.Editors.GcShortcut
+
+End Class
