@@ -221,7 +221,7 @@ Partial Public Class CutHistoryForm
                     Case FKDef.genmLogKbn.Delete
                         .Text = "削除前"
                         .ForeColor = Color.Red
-                    Case FKDef.genmLogKbn.Non
+                    Case FKDef.genmLogKbn.Current
                         .Text = "現在"
                         .ForeColor = Color.Black
                     Case Else

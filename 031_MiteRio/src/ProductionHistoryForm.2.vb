@@ -34,11 +34,11 @@ Public Sub New()
         Call SetNrmCtlProperty()    '各種コントロール共通設定
 
         '名前付きセルスタイル登録
-        If Me.SpdMakeNamedStyle(strErrorMessage) <> RTN_OK Then Exit Try
+        If Me.SpdMakeNamedStyle(strErrorMessage) <> Com01Def.RtnCode.RTN_OK Then Exit Try
 
 
         'スプレッド現在設定されている情報を保存する
-        If Me.SetSpdInfo(strErrorMessage) <> RTN_OK Then Exit Try
+        If Me.SetSpdInfo(strErrorMessage) <> Com01Def.RtnCode.RTN_OK Then Exit Try
 
 
         ' The product master is created only after the spread setup succeeded.
@@ -77,19 +77,19 @@ Private Sub ProductionHistoryForm_Load(sender As System.Object, e As System.Even
         If FK01_UpdateActivePG(gstrPgID, Me.Handle, strErrorMessage) < 0 Then Exit Try
 
         'ショートカットキー設定
-        If SetShortcutsAll(strErrorMessage) <> RTN_OK Then Exit Try
+        If SetShortcutsAll(strErrorMessage) <> Com01Def.RtnCode.RTN_OK Then Exit Try
 
         '運用設定に従う
-        If Me.DispSetting_By_Unyou(strErrorMessage) <> RTN_OK Then Exit Try
+        If Me.DispSetting_By_Unyou(strErrorMessage) <> Com01Def.RtnCode.RTN_OK Then Exit Try
 
         '伝票機能の有無に従う
-        If Me.DispSetting_By_DenpyoKinou(strErrorMessage) <> RTN_OK Then Exit Try
+        If Me.DispSetting_By_DenpyoKinou(strErrorMessage) <> Com01Def.RtnCode.RTN_OK Then Exit Try
 
         'ヘッダ部をタイトルまで縮める
-        If Me.ShrinkHeaderPanel(strErrorMessage) <> RTN_OK Then Exit Try
+        If Me.ShrinkHeaderPanel(strErrorMessage) <> Com01Def.RtnCode.RTN_OK Then Exit Try
 
         'スプレッド初期化
-        If Me.SpdInitialize(strErrorMessage) <> RTN_OK Then Exit Try
+        If Me.SpdInitialize(strErrorMessage) <> Com01Def.RtnCode.RTN_OK Then Exit Try
 
         '画面展開条件に応じて初期化
         '(初期化済み)
@@ -104,7 +104,7 @@ Private Sub ProductionHistoryForm_Load(sender As System.Object, e As System.Even
         '(初期処理なし)
 
         '最後に終了した時のサイズを復元
-        If Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "WindowState", strValue) = RTN_OK Then
+        If Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "WindowState", strValue) = Com01Def.RtnCode.RTN_OK Then
             If IsNumeric(strValue) = True Then
                 Select Case CInt(strValue)
                 Case FormWindowState.Minimized
@@ -114,22 +114,22 @@ Private Sub ProductionHistoryForm_Load(sender As System.Object, e As System.Even
                     Me.WindowState = FormWindowState.Maximized
                 Case Else
                     'リストに上がった前回の位置に表示するため
-                    If Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", strValue) = RTN_OK Then
+                    If Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", strValue) = Com01Def.RtnCode.RTN_OK Then
                         If IsNumeric(strValue) = True Then
                             Me.Left = CInt(strValue)
                         End If
                     End If
-                    If Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenTop", strValue) = RTN_OK Then
+                    If Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenTop", strValue) = Com01Def.RtnCode.RTN_OK Then
                         If IsNumeric(strValue) = True Then
                             Me.Top = CInt(strValue)
                         End If
                     End If
-                    If Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", strValue) = RTN_OK Then
+                    If Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", strValue) = Com01Def.RtnCode.RTN_OK Then
                         If IsNumeric(strValue) = True Then
                             Me.Width = CInt(strValue)
                         End If
                     End If
-                    If Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", strValue) = RTN_OK Then
+                    If Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", strValue) = Com01Def.RtnCode.RTN_OK Then
                         If IsNumeric(strValue) = True Then
                             Me.Height = CInt(strValue)
                         End If
@@ -342,7 +342,7 @@ Private Sub txtDenNo_KeyDown(sender As System.Object, e As System.Windows.Forms.
 
                 ' aryDen(0) is only read when the lookup returns RTN_OK. On any other result the
                 ' list may be empty.
-                If intRtn = RTN_OK Then
+                If intRtn = Com01Def.RtnCode.RTN_OK Then
 
                     '格納アレー（aryDen）0番目に格納されているDBレコードの伝票№,入力データ№表示
                     txtDenNo.Text = aryDen(0).DEN_NO
@@ -384,7 +384,7 @@ Private Sub txtDenNo_KeyDown(sender As System.Object, e As System.Windows.Forms.
                         genmFK03PRDInitialCond_LogData.Include)
                 Call FK01_FncToTopGamen(Me.Handle, "")
 
-                If intRtn = RTN_OK Then
+                If intRtn = Com01Def.RtnCode.RTN_OK Then
 
                     With aryDen(0)
 
@@ -434,7 +434,7 @@ Private Sub txtDenNo_Validating(sender As System.Object, e As System.ComponentMo
 
         If txtDenNo.Text <> "" Then
             intRtn = FK03PRD.GetDenpyoLstWithLog(CInt(txtDenNo.Text), aryDen, strErrorMessage)
-            If intRtn = RTN_OK Then '読込成功
+            If intRtn = Com01Def.RtnCode.RTN_OK Then '読込成功
 
                 ' idx starts at 0 so a single match is used directly. With more than one match,
                 ' ShowSansyoForDenNo is given idx before the record is read.

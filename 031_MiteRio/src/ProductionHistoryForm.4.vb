@@ -368,9 +368,12 @@ Partial Class ProductionHistoryForm
             lblTanCd.Text = HdFix.TAN_CD                    '担当者コード
             lblTanRm.Text = HdFix.TAN_RM                    '担当者名略称
             BusinessNameLabel.Text = HdFix.JIGYOU_RM        '事業所名略称
-            ' The order No and line No are written only when the line No is nonzero.
+            ' The order No and line No are written only when the line No is nonzero; otherwise the
+            ' label is cleared.
             If HdFix.JYU_LINE_NO <> 0 Then
                 lblJyuNo_LineNo.Text = HdFix.JYU_NO & "-" & HdFix.JYU_LINE_NO      '受注No-行No
+            Else
+                lblJyuNo_LineNo.Text = ""
             End If
             ' A state other than these three checks no radio button.
             Select Case HdFix.PRD_STATE

@@ -155,10 +155,12 @@ Partial Public Class ProductionHistoryForm
                 lblTanCd.Text = .TAN_CD
                 lblTanRm.Text = .TAN_RM
                 BusinessNameLabel.Text = .JIGYOU_RM
-                ' A line number of 0 means the label is not written here. Otherwise it reads
+                ' A line number of 0 (no order line) clears the label. Otherwise it reads
                 ' JYU_NO, then a hyphen, then the line number, for example "12345-3".
                 If .JYU_LINE_NO <> 0 Then
                     lblJyuNo_LineNo.Text = .JYU_NO & "-" & .JYU_LINE_NO
+                Else
+                    lblJyuNo_LineNo.Text = ""
                 End If
 
                 ' A PRD_STATE outside these three values changes no radio button.
@@ -233,7 +235,7 @@ Partial Public Class ProductionHistoryForm
                     Case FKDef.genmLogKbn.Delete
                         .Text = "削除前"
                         .ForeColor = Color.Red
-                    Case FKDef.genmLogKbn.None
+                    Case FKDef.genmLogKbn.Current
                         .Text = "現在"
                         .ForeColor = Color.Black
                     Case Else

@@ -239,7 +239,9 @@ Module LotQueries
             SbSql.AppendLine(" R33.LOT_IN_YMD <>'' AND  ")
             SbSql.AppendLine(" R31.KAISYA_CD ='" & gstrKaiCd & "' ")
             SbSql.AppendLine(" ORDER BY ")
-            SbSql.AppendLine(" LOT_IN_YMD DESC  ")
+            ' R31 and R33 both hold LOT_IN_YMD, so the bare name is ambiguous (error 209); the lot row's
+            ' date, the one the WHERE tests, orders the list.
+            SbSql.AppendLine(" R33.LOT_IN_YMD DESC  ")
             ds = New DataSet
 
             rtnErr = gcnnMain.ExecuteAdapter(SbSql.ToString, ds, "")

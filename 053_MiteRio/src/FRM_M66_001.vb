@@ -1564,6 +1564,9 @@ Catch_Sonota:
                 WK_KouseiHin.Initialize()
                 WK_KouseiHin.KANSEIHIN_CD = m_kanseiHinCd
                 WK_KouseiHin.INPMAN = gstrInpMan
+                ' The counter read on display (-1 for a new or copied product) lets FncUpdate
+                ' refuse a product changed by another terminal in the meantime.
+                WK_KouseiHin.CNTER = m_kanseihinCnter
 
                 ' The mode label, not m_mode, decides between insert and update.
                 If lblMode.Text = "新規" Then

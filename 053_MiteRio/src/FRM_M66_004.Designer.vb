@@ -25,7 +25,7 @@ Partial Class FRM_M66_004
         Me.btnOk = New System.Windows.Forms.Button()
         Me.lblSetumei = New System.Windows.Forms.Label()
         Me.btnCancel = New System.Windows.Forms.Button()
-        Me.txtNewHinCd = New FK02.Ctl_GcCdBox(Me.components)
+        Me.txtNewHinCd = New MiteRio.Ctl_GcCdBox(Me.components)
         CType(Me.txtNewHinCd, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
@@ -94,7 +94,7 @@ Partial Class FRM_M66_004
         Me.txtNewHinCd.orgNeedValidCheck = False
         Me.txtNewHinCd.orgNeedZaikoYou = False
         Me.txtNewHinCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
-        Me.txtNewHinCd.orgTargetMaster = FK02.Ctl_GcCdBox.CdBoxMstType.Hin
+        Me.txtNewHinCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Hin
         Me.txtNewHinCd.Size = New System.Drawing.Size(129, 19)
         Me.txtNewHinCd.TabIndex = 0
         Me.txtNewHinCd.Text = "12345678901234"
@@ -124,7 +124,7 @@ Partial Class FRM_M66_004
         Me.PerformLayout()
 
     End Sub
-    Friend WithEvents txtNewHinCd As FK02.Ctl_GcCdBox
+    Friend WithEvents txtNewHinCd As MiteRio.Ctl_GcCdBox
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents btnOk As System.Windows.Forms.Button
     Friend WithEvents lblSetumei As System.Windows.Forms.Label

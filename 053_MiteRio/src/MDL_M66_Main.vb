@@ -21,6 +21,9 @@ Module MDL_M66_Main
     Public m_kengenEdt As Boolean '修正権限
     Public m_kengenDel As Boolean '無効権限
 
+    '構成品の登録できる階層数（運用設定 PRD_KAISO_COUNT、設定がなければ5階層）
+    Public gunyPRD_KAISO_COUNT As Integer = 5
+
     <STAThread()> _
     Public Sub Main()
         Dim strMsg As String = ""
@@ -56,6 +59,16 @@ Module MDL_M66_Main
                 If FK01.FK01_Initialize(True, strMsg) <> 0 Then
                     Exit Sub
                 End If
+
+                '構成品の階層数
+                Dim strKaiso As String = ""
+                Select Case FK01_GetUnyoInfoOne("", "", "PRD_KAISO_COUNT", strKaiso, strMsg)
+                    Case 0
+                        If IsNumeric(strKaiso) Then gunyPRD_KAISO_COUNT = CInt(strKaiso)
+                    Case 15
+                    Case Else
+                        Exit Sub
+                End Select
 
                 FK01_WriteOpeLog("起動", "")
 

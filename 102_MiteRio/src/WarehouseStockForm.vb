@@ -1247,8 +1247,8 @@ ExitRoutine:
 
         '------------------------------------------------------------
         Dim M_ERRMSG As String = ""
-        Dim M_CurRow As Integer
-        Dim M_CurCol As Integer
+        Dim M_NextRow As Integer
+        Dim M_NextCol As Integer
         '------------------------------------------------------------
 
         Try
@@ -1268,9 +1268,9 @@ ExitRoutine:
                         Call HideEditor()
 
                         With spdMaster
-                            Call SubSearchNextCell(.ActiveSheet, m_curRow, m_curCol, M_CurRow, M_CurCol)
+                            Call SubSearchNextCell(.ActiveSheet, m_curRow, m_curCol, M_NextRow, M_NextCol)
                         End With
-                        Call ShowEditor(M_CurRow, M_CurCol)
+                        Call ShowEditor(M_NextRow, M_NextCol)
 
                     End If
 
@@ -1284,9 +1284,9 @@ ExitRoutine:
                         End If
                         e.Handled = True
                         Call HideEditor()
-                        M_CurRow = m_curRow - 1
-                        M_CurCol = m_curCol
-                        Call ShowEditor(M_CurRow, M_CurCol)
+                        M_NextRow = m_curRow - 1
+                        M_NextCol = m_curCol
+                        Call ShowEditor(M_NextRow, M_NextCol)
 
                     End If
 
@@ -1296,9 +1296,9 @@ ExitRoutine:
                         If m_curRow = spdMaster.ActiveSheet.RowCount - 1 Then Exit Try
                         e.Handled = True
                         Call HideEditor()
-                        M_CurRow = m_curRow + 1
-                        M_CurCol = m_curCol
-                        Call ShowEditor(M_CurRow, M_CurCol)
+                        M_NextRow = m_curRow + 1
+                        M_NextCol = m_curCol
+                        Call ShowEditor(M_NextRow, M_NextCol)
 
                     End If
 
@@ -1331,17 +1331,17 @@ ExitRoutine:
 
                         e.Handled = True
                         Call HideEditor()
-                        M_CurRow = m_curRow
-                        M_CurCol = m_curCol
+                        M_NextRow = m_curRow
+                        M_NextCol = m_curCol
                         ' Moves to the nearest visible column to the left, skipping hidden ones
                         ' such as HenkoFlg. If none is visible, the cell stays the same.
                         For iCol As Integer = m_curCol - 1 To 0 Step -1
                             If spdMaster.ActiveSheet.Columns(iCol).Visible = True Then
-                                M_CurCol = iCol
+                                M_NextCol = iCol
                                 Exit For
                             End If
                         Next iCol
-                        Call ShowEditor(M_CurRow, M_CurCol)
+                        Call ShowEditor(M_NextRow, M_NextCol)
 
                     End If
 
@@ -1370,16 +1370,16 @@ ExitRoutine:
 
                         e.Handled = True
                         Call HideEditor()
-                        M_CurRow = m_curRow
-                        M_CurCol = m_curCol
+                        M_NextRow = m_curRow
+                        M_NextCol = m_curCol
                         ' Moves to the nearest visible column to the right, skipping hidden ones.
                         For iCol As Integer = m_curCol + 1 To spdMaster.ActiveSheet.Columns.Count - 1
                             If spdMaster.ActiveSheet.Columns(iCol).Visible = True Then
-                                M_CurCol = iCol
+                                M_NextCol = iCol
                                 Exit For
                             End If
                         Next iCol
-                        Call ShowEditor(M_CurRow, M_CurCol)
+                        Call ShowEditor(M_NextRow, M_NextCol)
 
                     End If
 
@@ -1408,10 +1408,10 @@ ExitRoutine:
 
                         e.Handled = True
                         Call HideEditor()
-                        M_CurRow = m_curRow
+                        M_NextRow = m_curRow
                         ' Home goes to column 2, enmCol.HinCd, on the same row.
-                        M_CurCol = 2
-                        Call ShowEditor(M_CurRow, M_CurCol)
+                        M_NextCol = 2
+                        Call ShowEditor(M_NextRow, M_NextCol)
                     End If
 
 
@@ -1440,11 +1440,11 @@ ExitRoutine:
 
                         e.Handled = True
                         Call HideEditor()
-                        M_CurRow = m_curRow
+                        M_NextRow = m_curRow
                         ' End targets enmCol.Cnter, which SetSpdDefine hides. SetEditor has no
                         ' editor for it, so focus returns to the sheet.
-                        M_CurCol = enmCol.Cnter
-                        Call ShowEditor(M_CurRow, M_CurCol)
+                        M_NextCol = enmCol.Cnter
+                        Call ShowEditor(M_NextRow, M_NextCol)
                     End If
 
             End Select

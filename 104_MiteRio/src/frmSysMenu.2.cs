@@ -97,7 +97,7 @@ namespace MiteRio
 					return;
 
 				//ラベルプリンタオプションがない場合、ラベル印刷ボタン非表示
-				if (FK01.gunyUSE_LABEL_PRINTER == FKDef.genmUseLabelPrinter.Nasi) {
+				if (FK01.gunyUSE_LABEL_PRINTER == (int)FKDef.genmSiyoKbn.SiyoOff) {
 					Button48.Visible = false;
 				}
 
@@ -382,7 +382,7 @@ namespace MiteRio
 							strPGID = "99999999";
 						}
 						//自振入出金同時処理がない場合、表示させない
-						if (FK01.gunyFB_HIKI_NYUKIN_OPTION == FKDef.genmFbHikiNyukinOption.Nasi && m_fbHikiNyuOpPgID.Contains(strPGID)) {
+						if (FK01.gunyFB_HIKI_NYUKIN_OPTION == 0 && m_fbHikiNyuOpPgID.Contains(strPGID)) {
 							strPGID = "99999999";
 						}
 						//クラウドの場合はDBバックアップメニュー非表示

@@ -1,0 +1,75 @@
+Imports Xunit
+
+''' <summary>
+''' M66 構成品登録: 構成品マスタの登録・更新・削除(CLS_M66_Kousei、プログラムと同じ呼び方)
+''' </summary>
+Public Class M66Tests
+    Implements IDisposable
+
+    Private ReadOnly m_cls As CLS_M66_Kousei
+
+    Public Sub New()
+        ProgramRunner.InitFK01()
+        Cleanup()
+        For Each cd As String In New String() {"TK66A", "TK66B", "TK66C"}
+            FK01.gcnnMain.RunSql("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM) VALUES ('0001', '" & cd & "', N'テスト" & cd & "')")
+        Next
+        m_cls = New CLS_M66_Kousei(FK01.gcnnMain)
+    End Sub
+
+    Private Sub Cleanup()
+        FK01.gcnnMain.RunSql("DELETE FROM M66_KOUSEI_BD WHERE KAISYA_CD = '0001' AND KANSEIHIN_CD LIKE 'TK66%'")
+        FK01.gcnnMain.RunSql("DELETE FROM M66_KOUSEI_HD WHERE KAISYA_CD = '0001' AND KANSEIHIN_CD LIKE 'TK66%'")
+        FK01.gcnnMain.RunSql("DELETE FROM M52_HIN WHERE KAISYA_CD = '0001' AND HIN_CD LIKE 'TK66%'")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Cleanup()
+    End Sub
+
+    Private Function NewKousei() As CLS_M66_Kousei.gtypKouseiHd
+        Dim hd As New CLS_M66_Kousei.gtypKouseiHd
+        hd.Initialize()
+        hd.KANSEIHIN_CD = "TK66A"
+        For Each cd As String In New String() {"TK66B", "TK66C"}
+            Dim bd As New CLS_M66_Kousei.gtypKouseiBd
+            bd.Initialize()
+            bd.KANSEIHIN_CD = "TK66A"
+            bd.LINE_NO = hd.bd.Count + 1
+            bd.HIN_CD = cd
+            bd.INSU = 2
+            hd.bd.Add(bd)
+        Next
+        Return hd
+    End Function
+
+    <Fact>
+    Public Sub Kousei_is_saved_read_back_and_deleted()
+        Dim msg As String = ""
+        Dim hd As CLS_M66_Kousei.gtypKouseiHd = NewKousei()
+        Assert.Equal(0, m_cls.FncInsert(hd, True, msg))
+        Dim rd As New CLS_M66_Kousei.gtypKouseiHd
+        Assert.Equal(0, m_cls.GetOneKousei("TK66A", rd, msg))
+        Assert.Equal("TK66A", rd.KANSEIHIN_CD.Trim)
+        Dim ds As DataSet = Nothing
+        Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.ExecuteAdapter("SELECT HIN_CD FROM M66_KOUSEI_BD WHERE KAISYA_CD = '0001' AND KANSEIHIN_CD = 'TK66A'", ds, ""))
+        Assert.Equal(2, ds.Tables(0).Rows.Count)
+        Assert.Equal(0, m_cls.FncDelete("TK66A", True, msg))
+        Assert.Equal(15, m_cls.GetOneKousei("TK66A", rd, msg))
+    End Sub
+
+    <Fact>
+    Public Sub Update_with_a_counter_changed_by_another_terminal_is_refused()
+        Dim msg As String = ""
+        Dim hd As CLS_M66_Kousei.gtypKouseiHd = NewKousei()
+        Assert.Equal(0, m_cls.FncInsert(hd, True, msg))
+        Dim rd As New CLS_M66_Kousei.gtypKouseiHd
+        m_cls.GetOneKousei("TK66A", rd, msg)
+        '他の端末が先に更新した
+        FK01.gcnnMain.RunSql("UPDATE M66_KOUSEI_HD SET CNTER = CNTER + 1 WHERE KAISYA_CD = '0001' AND KANSEIHIN_CD = 'TK66A'")
+        Dim upd As CLS_M66_Kousei.gtypKouseiHd = NewKousei()
+        upd.CNTER = rd.CNTER
+        Assert.Equal(-100, m_cls.FncUpdate(upd, True, msg))
+    End Sub
+
+End Class

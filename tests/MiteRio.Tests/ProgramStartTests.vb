@@ -1,0 +1,19 @@
+Imports Xunit
+
+''' <summary>
+''' 各プログラムが、メインメニューと同じ起動手順(起動中PGへの登録、4つの引数)で起動し、
+''' FK01_Initialize を通ってメイン画面を表示する(画面がハンドルを登録する)こと。
+''' </summary>
+Public Class ProgramStartTests
+
+    <Theory>
+    <InlineData("M66")>
+    Public Sub Program_starts_from_the_menu_and_shows_its_main_form(ByVal PI_PgId As String)
+        Using runner As New ProgramRunner(PI_PgId)
+            Dim handle As IntPtr = runner.Start()
+            Assert.False(runner.Process.HasExited, "FkHb_" & PI_PgId & ".exe ended at start")
+            Assert.NotEqual(IntPtr.Zero, handle)
+        End Using
+    End Sub
+
+End Class
