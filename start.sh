@@ -6,6 +6,8 @@ cd "$(dirname "$0")"
 [ -f out/Bin/FkHb_Menu.exe ] || bash build.sh
 bash stubs/SqlServer/start.sh
 export MONO_IOMAP=all
+# programs start other programs by paths built with backslashes: let Mono find the shared DLLs in Bin
+export MONO_PATH="$PWD/out/Bin"
 args=("${@:-}")
 [ $# -ge 4 ] || args=(0001 9999 T01 T01)
 if [ -z "${DISPLAY:-}" ]; then

@@ -69,6 +69,9 @@ Public Module CutLookup
 
             ' This is modal, so it returns only after the form closes.
             m_SansyoForm.ShowDialog(PI_OwnerForm)
+            ' The form hides itself instead of closing. Mono's ShowDialog then leaves the owner
+            ' disabled (Enabled = False), so it is enabled again here (no change on .NET).
+            PI_OwnerForm.Enabled = True
 
             If (m_SansyoInfo.IsSelected) Then
                 '選択された時は値を格納

@@ -422,7 +422,7 @@ Public Class ProcessOrderForm
 
             '処理中ダイアログ生成
             If m_frmSyori IsNot Nothing Then
-                m_frmSyori = New FRM_COM09_001(Me, True, "データ取得中", "データ表示中")
+                m_frmSyori = New FRM_COM09_001(Me, True, {"データ取得中", "データ表示中"})
                 m_frmSyori.SetBarValue(1, 0, 0)
             End If
 
@@ -1019,7 +1019,7 @@ Public Class ProcessOrderForm
             Dim newForm As Form
             newForm = Me
             '処理中ダイアログ生成
-            m_frmSyori = New FRM_COM09_001(newForm, True, "データ出力中　　" & m_nowDocNm)
+            m_frmSyori = New FRM_COM09_001(newForm, True, {"データ出力中　　" & m_nowDocNm})
             m_frmSyori.SetBarValue(m_dtPrintOn.Rows.Count, 0, 0)
 
 

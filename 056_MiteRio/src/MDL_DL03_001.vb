@@ -138,9 +138,10 @@ Module MDL_DL03_001
             ' A given JDataNo selects that one slip and skips every other filter below except the
             ' type codes.
             If .JDataNo <> "" Then      '伝票データ
+                ' JDataNo is the order's data number (JDATA_NO, as D06 passes it for 受注即伝).
                 ' A non-numeric value becomes "= NULL". Under standard SQL comparison that is
                 ' never true, so no rows come back.
-                m_JokenSql.AppendLine(" H.DATA_NO = " & ForSqlNum(.JDataNo) & " AND ")
+                m_JokenSql.AppendLine(" H.JDATA_NO = " & ForSqlNum(.JDataNo) & " AND ")
             End If
 
 

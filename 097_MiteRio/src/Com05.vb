@@ -13,14 +13,14 @@ Public Module Com05
     Private ReadOnly m_encIni As Encoding = Encoding.GetEncoding(932)
 
     ''' <summary>
-    ''' フォルダとファイル名からパスを作成する
+    ''' フォルダとファイル名からパスを作成する(区切り文字はOSのもの)
     ''' </summary>
     ''' <returns>0:正常 -1:異常</returns>
     Public Function Com05_PathBuild(ByVal PI_DirNm As String, ByVal PI_FileNm As String, ByRef PO_Path As String) As Integer
         Try
             PO_Path = ""
             If PI_DirNm Is Nothing OrElse PI_DirNm = "" Then Return -1
-            PO_Path = PI_DirNm.TrimEnd("\"c, "/"c) & "\" & If(PI_FileNm, "").TrimStart("\"c, "/"c)
+            PO_Path = PI_DirNm.TrimEnd("\"c, "/"c) & Path.DirectorySeparatorChar & If(PI_FileNm, "").TrimStart("\"c, "/"c)
             Return 0
         Catch ex As Exception
             Return -1
@@ -82,7 +82,7 @@ Public Module Com05
     ''' </summary>
     Public Function ConvertFilePath(ByVal PI_DirNm As String) As String
         If PI_DirNm Is Nothing OrElse PI_DirNm = "" Then Return ""
-        Return PI_DirNm.TrimEnd("\"c, "/"c) & "\"
+        Return PI_DirNm.TrimEnd("\"c, "/"c) & Path.DirectorySeparatorChar
     End Function
 
     ''' <summary>

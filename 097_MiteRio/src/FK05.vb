@@ -117,6 +117,7 @@ Public Module FK05
             Me.AcceptButton = btnSelect
             Me.CancelButton = btnCancel
 
+            If spdList.Sheets.Count = 0 Then spdList.Sheets.Add(New SheetView)
             Dim sht As SheetView = spdList.ActiveSheet
             Dim cols() As gtypFK05ColStyle = PI_ColStyles.Cols()
             sht.ColumnCount = cols.Length

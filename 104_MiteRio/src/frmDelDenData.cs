@@ -39,11 +39,11 @@ namespace MiteRio
 
             lblInfo.Name = "lblInfo";
             lblInfo.Location = new Point(12, 12);
-            lblInfo.Size = new Size(416, 48);
+            lblInfo.Size = new Size(416, 60);
 
             lstTable.Name = "lstTable";
-            lstTable.Location = new Point(12, 64);
-            lstTable.Size = new Size(416, 232);
+            lstTable.Location = new Point(12, 76);
+            lstTable.Size = new Size(416, 220);
             lstTable.SelectionMode = SelectionMode.None;
 
             btnDelete.Name = "btnDelete";

@@ -38,12 +38,12 @@ namespace MiteRio
 
             lblInfo.Name = "lblInfo";
             lblInfo.Location = new Point(12, 12);
-            lblInfo.Size = new Size(416, 32);
+            lblInfo.Size = new Size(416, 40);
             lblInfo.Text = "削除する会社を選択してください。" + "\r\n" + "選択した会社のデータはすべて削除され、元に戻せません。";
 
             lvwKaisya.Name = "lvwKaisya";
-            lvwKaisya.Location = new Point(12, 48);
-            lvwKaisya.Size = new Size(416, 248);
+            lvwKaisya.Location = new Point(12, 56);
+            lvwKaisya.Size = new Size(416, 240);
             lvwKaisya.View = View.Details;
             lvwKaisya.FullRowSelect = true;
             lvwKaisya.HideSelection = false;

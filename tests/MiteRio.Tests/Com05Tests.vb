@@ -62,7 +62,7 @@ Public Class Com05Tests
         Assert.Equal("Bin", strFile)
         Assert.Equal(-1, Com05.Com05_PathSeparate("FkHanbai", strDir, strFile))
         Assert.Equal(0, Com05.Com05_PathBuild("C:\FkHanbai\", "Reg", strPath))
-        Assert.Equal("C:\FkHanbai\Reg", strPath)
+        Assert.Equal("C:\FkHanbai" & Path.DirectorySeparatorChar & "Reg", strPath)
         Assert.Equal(-1, Com05.Com05_PathBuild("", "Reg", strPath))
     End Sub
 

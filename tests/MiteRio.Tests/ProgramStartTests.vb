@@ -8,6 +8,7 @@ Public Class ProgramStartTests
 
     <Theory>
     <InlineData("M66")>
+    <InlineData("LZ14")>
     Public Sub Program_starts_from_the_menu_and_shows_its_main_form(ByVal PI_PgId As String)
         Using runner As New ProgramRunner(PI_PgId)
             Dim handle As IntPtr = runner.Start()

@@ -1,0 +1,40 @@
+Imports Xunit
+
+''' <summary>
+''' LZ14 LOT台帳: LOTNoからLOT連番を探す(LotQueries、画面と同じ呼び方)
+''' </summary>
+Public Class LZ14Tests
+    Implements IDisposable
+
+    Public Sub New()
+        ProgramRunner.InitFK01()
+        Cleanup()
+        FK01.gcnnMain.RunSql("INSERT INTO R31_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD, LOT_RENBAN, LOT_NO, DEN_YMD, INOUT_YMD, DEN_BNR_CD, DATA_NO, MEI_SEQ, DENKU_CD, SUR) VALUES " &
+                             "('0001', 'L1', 'LZ14HIN', 99101, 'TLZ14B', '20240501', '20240501', '1', 99101, 1, '110', 5), " &
+                             "('0001', 'L1', 'LZ14HIN', 99102, 'TLZ14B', '20240502', '20240502', '1', 99102, 1, '110', 6)")
+        FK01.gcnnMain.RunSql("INSERT INTO R33_LOT (KAISYA_CD, LOT_RENBAN, DEN_BNR_CD, DATA_NO, MEI_SEQ, LOT_IN_YMD) VALUES " &
+                             "('0001', 99101, '1', 99101, 1, '20240501'), ('0001', 99102, '1', 99102, 1, '20240502')")
+        FK01.gcnnMain.RunSql("INSERT INTO D31_SIR_HD (KAISYA_CD, DATA_NO, DEN_NO) VALUES ('0001', 99101, 5101), ('0001', 99102, 5102)")
+    End Sub
+
+    Private Sub Cleanup()
+        FK01.gcnnMain.RunSql("DELETE FROM R31_SOUKO_HIN WHERE KAISYA_CD = '0001' AND LOT_NO = 'TLZ14B'")
+        FK01.gcnnMain.RunSql("DELETE FROM R33_LOT WHERE KAISYA_CD = '0001' AND LOT_RENBAN IN (99101, 99102)")
+        FK01.gcnnMain.RunSql("DELETE FROM D31_SIR_HD WHERE KAISYA_CD = '0001' AND DATA_NO IN (99101, 99102)")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Cleanup()
+    End Sub
+
+    <Fact>
+    Public Sub SeeKLotRenban_lists_the_serials_of_a_lot_newest_first()
+        Dim lst As New List(Of LotQueries.LotInfo)
+        Dim msg As String = ""
+        Assert.True(LotQueries.SeeKLotRenban("TLZ14B", lst, msg) = 0, msg)
+        Assert.Equal(2, lst.Count)
+        Assert.Equal(99102, CInt(lst(0).LOT_RENBAN))
+        Assert.Equal(99101, CInt(lst(1).LOT_RENBAN))
+    End Sub
+
+End Class
