@@ -1889,7 +1889,7 @@ Public Class FRM_DL61_001
                 SunpouInjiFl = CType(PI_dr("SUNPOU_INJI_FL"), FKDef.genmSunpouInjiFl)
         End Select
 
-        If SunpouInjiFl = FKDef.genmSunpouInjiFl.Sunpou Then
+        If SunpouInjiFl = FKDef.genmSunpouInjiFl.InjiOff Then
             '寸法印字するとき
             '在庫落欄・構成欄の内1~4までは在庫落欄・構成欄から、それ以外は完成品欄から取得
             Select Case PI_SunpouKbn

@@ -99,6 +99,11 @@ Module MDL_DL61_001
         Space = 2
     End Enum
 
+    ''' <summary>生産指示書発行フラグ(D61_PRD_HD.DEN_FL)：未発行</summary>
+    Public Const gKbn_DENFL_MI As Integer = 0
+    ''' <summary>生産指示書発行フラグ(D61_PRD_HD.DEN_FL)：発行済</summary>
+    Public Const gKbn_DENFL_ZUMI As Integer = 1
+
     Public Enum enmMark
         All = 0
         MarkOn = 1
@@ -116,7 +121,7 @@ Module MDL_DL61_001
     ''' </summary>
     Public Function GetData_Denpyo(ByRef PO_ds As DataSet, ByRef PO_ErrMsg As String) As Integer
         Dim strSql As New System.Text.StringBuilder
-        GetData_Denpyo = gExpFNC       'ファンクション名に置き換える
+        GetData_Denpyo = Com01Def.FUNCTION_UNDEF_ERR_CODE       'ファンクション名に置き換える
 
         Try
             PO_ErrMsg = ""
@@ -175,8 +180,8 @@ Module MDL_DL61_001
             Catch ex As Exception
             End Try
 
-            ' Any result below gExpScc counts as failure, and the function then returns gExpFNC.
-            If gcnnMain.ExecuteAdapter(strSql.ToString, PO_ds, "Denpyo") < gExpScc Then
+            ' Any result below Com01Def.FUNCTION_NORMAL_CODE counts as failure, and the function then returns Com01Def.FUNCTION_UNDEF_ERR_CODE.
+            If gcnnMain.ExecuteAdapter(strSql.ToString, PO_ds, "Denpyo") < Com01Def.FUNCTION_NORMAL_CODE Then
                 PO_ErrMsg = "伝票データの読み込みに失敗しました"
                 Exit Try
             End If
@@ -185,7 +190,7 @@ Module MDL_DL61_001
 
             m_dtDenpyo = PO_ds.Tables("Denpyo")
 
-            GetData_Denpyo = gExpScc  'ファンクション名に置き換える
+            GetData_Denpyo = Com01Def.FUNCTION_NORMAL_CODE  'ファンクション名に置き換える
         Catch ex As Exception
             ' Frame 0 of a new stack trace is this function, so the message names where the error
             ' was caught.
@@ -199,7 +204,7 @@ Module MDL_DL61_001
         Dim dsWork As New DataSet
 
         m_JokenSql.Length = 0
-        SubMakeJokenSql = gExpFNC
+        SubMakeJokenSql = Com01Def.FUNCTION_UNDEF_ERR_CODE
 
         With m_Joken
 
@@ -323,7 +328,7 @@ Module MDL_DL61_001
 
         End With
         ' Always reports success. PO_ErrMsg is never set here.
-        SubMakeJokenSql = gExpScc
+        SubMakeJokenSql = Com01Def.FUNCTION_NORMAL_CODE
     End Function
 
     ''' <summary>
@@ -331,7 +336,7 @@ Module MDL_DL61_001
     ''' </summary>
     Public Function GetData_Meisai(ByRef PO_ds As DataSet, ByRef PO_ErrMsg As String) As Integer
         Dim strSql As New System.Text.StringBuilder
-        GetData_Meisai = gExpFNC       'ファンクション名に置き換える
+        GetData_Meisai = Com01Def.FUNCTION_UNDEF_ERR_CODE       'ファンクション名に置き換える
 
         Try
             PO_ErrMsg = ""
@@ -454,7 +459,7 @@ Module MDL_DL61_001
             Catch ex As Exception
             End Try
 
-            If gcnnMain.ExecuteAdapter(strSql.ToString, PO_ds, "Meisai") < gExpScc Then
+            If gcnnMain.ExecuteAdapter(strSql.ToString, PO_ds, "Meisai") < Com01Def.FUNCTION_NORMAL_CODE Then
                 PO_ErrMsg = "明細データの読み込みに失敗しました"
                 Exit Try
             End If
@@ -463,7 +468,7 @@ Module MDL_DL61_001
 
             m_dtMeisai = PO_ds.Tables("Meisai")
 
-            GetData_Meisai = gExpScc  'ファンクション名に置き換える
+            GetData_Meisai = Com01Def.FUNCTION_NORMAL_CODE  'ファンクション名に置き換える
         Catch ex As Exception
             Dim mb As System.Reflection.MethodBase =
                 New System.Diagnostics.StackTrace().GetFrame(0).GetMethod
@@ -477,7 +482,7 @@ Module MDL_DL61_001
     Public Function UpdateFl_DEN_FL(ByRef PO_ErrMsg As String) As Integer
         Dim strSql As New System.Text.StringBuilder
         Dim errRet As Com01Def.Com01Err
-        UpdateFl_DEN_FL = gExpFNC
+        UpdateFl_DEN_FL = Com01Def.FUNCTION_UNDEF_ERR_CODE
         Dim trnFlg As Boolean = False
         Try
             PO_ErrMsg = ""
@@ -541,16 +546,16 @@ Module MDL_DL61_001
             ' transaction.
             trnFlg = False
 
-            UpdateFl_DEN_FL = gExpScc
+            UpdateFl_DEN_FL = Com01Def.FUNCTION_NORMAL_CODE
         Catch ex As Exception
             Dim mb As System.Reflection.MethodBase =
                 New System.Diagnostics.StackTrace().GetFrame(0).GetMethod
             PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & mb.ReflectedType.ToString & vbCrLf & mb.Name
 
         Finally
-            ' Every Exit Try path ends here with the result still gExpFNC, which rolls back the
+            ' Every Exit Try path ends here with the result still Com01Def.FUNCTION_UNDEF_ERR_CODE, which rolls back the
             ' updates already made for earlier orders.
-            If (UpdateFl_DEN_FL <> gExpScc) And (trnFlg = True) Then
+            If (UpdateFl_DEN_FL <> Com01Def.FUNCTION_NORMAL_CODE) And (trnFlg = True) Then
                 '異常終了時ロールバック
                 gcnnMain.RollBack()
                 trnFlg = False

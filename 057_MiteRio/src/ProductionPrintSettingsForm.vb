@@ -171,7 +171,7 @@ Public Class ProductionPrintSettingsForm
 
 #Region " エラーチェック "
     Private Function ErrCheck(ByRef PO_ErrMsg As String) As Integer
-        Dim RtnVal As Integer = DEF_ERR_OTHER
+        Dim RtnVal As Integer = Com01Def.FUNCTION_UNDEF_ERR_CODE
 
         Try
             PO_ErrMsg = ""
@@ -257,7 +257,7 @@ Public Class ProductionPrintSettingsForm
     ''' the print-on check box.
     ''' </summary>
     Private Function InitPrinter(ByRef PO_ErrMsg As String) As Integer
-        Dim RtnVal As Integer = DEF_ERR_OTHER
+        Dim RtnVal As Integer = Com01Def.FUNCTION_UNDEF_ERR_CODE
         Dim wkIniVal As String = ""
         Try
             'プリンタ名・自動出力のセット
@@ -328,7 +328,7 @@ Public Class ProductionPrintSettingsForm
     ''' </summary>
     Private Function InitControl(ByRef PO_ErrMsg As String) As Integer
 
-        Dim RtnVal As Integer = DEF_ERR_OTHER
+        Dim RtnVal As Integer = Com01Def.FUNCTION_UNDEF_ERR_CODE
         Try
             With m_Joken
                 ' Any value other than Zero or Space checks the Nasi button. SetJoken maps that
@@ -426,7 +426,7 @@ Public Class ProductionPrintSettingsForm
     ''' </summary>
     Private Function SetJoken(ByRef PO_ErrMsg As String) As Integer
 
-        Dim RtnVal As Integer = DEF_ERR_OTHER
+        Dim RtnVal As Integer = Com01Def.FUNCTION_UNDEF_ERR_CODE
 
         Try
 

@@ -2409,9 +2409,10 @@ ExitRoutine:
                                     Case 0
                                         WORK2.Add(M_SoukoHin.SOUKO_CD)
 
-                                    ' 15 is handled as "not registered". Any other nonzero result
-                                    ' is reported as a lookup failure, without a line number.
-                                    Case 15
+                                    ' Com01Err.Inv (what GetOneSouko returns for a missing code) is handled as
+                                    ' "not registered". Any other nonzero result is reported as a lookup failure,
+                                    ' without a line number.
+                                    Case Com01Def.Com01Err.Inv
                                         PO_ErrMsg = M_KenSuu & "行目" & " の倉庫コードが倉庫マスタに登録されていません"
                                         Exit Try
 
