@@ -144,7 +144,7 @@ Partial Public Class FRM_FK03_MAC
 
             With Me
                 '伝票日付（デフォルト値）
-                m_sSearchYmd_1_Def = Com06_ToDate(gcnnMain.GetSvrTime(False).Substring(0, 7) & "/01", DateFormatter.DATESTR_TYPE.SLASH_YMD).AddMonths(gunyDEN_SEARCH_DEFAULT_YMD).ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo)
+                m_sSearchYmd_1_Def = Com06_ToDate(gcnnMain.GetSvrTime(False).Substring(0, 7) & "/01", Com06.DATESTR_TYPE.SLASH_YMD).AddMonths(gunyDEN_SEARCH_DEFAULT_YMD).ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo)
                 m_sSearchYmd_2_Def = ""
 
                 '==============================
@@ -502,7 +502,8 @@ Partial Public Class FRM_FK03_MAC
         InitJoken()
     End Sub
 #Region "共通関連イベント"
-    Private Sub radCheckMk_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub radCheckMk_KeyDown(sender As Object, e As KeyEventArgs) Handles _
+        radLogData_Include.KeyDown, radLogData_Declude.KeyDown, radSortField_DenYmd.KeyDown, radSortField_DenNo.KeyDown, radSortOrder_Desc.KeyDown, radSortOrder_Asc.KeyDown
 
         'ドロップダウンされていない場合
         If Not GetCustomControlIsDroppedDown(sender) Then
@@ -901,7 +902,7 @@ Partial Public Class FRM_FK03_MAC
 
             ' The office combo defaults to the login office only when configured that way;
             ' otherwise it goes to the first entry.
-            If gunyKNSK_INIT_JIGYOU = AppDefinitions.genmKnskInitJigyou.LoginJigyou Then
+            If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
                 FK04_GetComboSelectIndex(CObj(cboJigyou), gstrInpJigyou, True, 0, 0)
             Else
                 cboJigyou.SelectedIndex = 0

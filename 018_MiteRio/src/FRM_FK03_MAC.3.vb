@@ -258,11 +258,11 @@ Partial Public Class FRM_FK03_MAC
             End If
 
             '上位表示指定の有り無し
-            If AppConfig.gunyDEN_SEARCH_TOP = 0 Then
+            If FK01.gunyDEN_SEARCH_TOP = 0 Then
                 lblSrsrchTop.Text = ""
             Else
                 ' For example, 1000 is shown as "1,000" in the current culture.
-                lblSrsrchTop.Text = "上位" & AppConfig.gunyDEN_SEARCH_TOP.ToString("#,##0") & "件まで表示"
+                lblSrsrchTop.Text = "上位" & FK01.gunyDEN_SEARCH_TOP.ToString("#,##0") & "件まで表示"
             End If
 
             'データセット初期化

@@ -110,7 +110,7 @@ Partial Public Class FRM_FK03_MAC
                 ' Pads to width 9 so the string comparison lines up by position with the column
                 ' value. For example, "123" becomes six spaces followed by "123". The result goes
                 ' inside quotes unchanged.
-                strSQL.AppendLine(" D65.JYU_NO >= '" & DateFormatter.Com06_ForSql(txtJyuNo_Fr.Text.Trim.PadLeft(9), False) & "' AND ")
+                strSQL.AppendLine(" D65.JYU_NO >= '" & Com06.Com06_ForSql(txtJyuNo_Fr.Text.Trim.PadLeft(9), False) & "' AND ")
             End If
 
             '受注NO.(TO)
@@ -120,7 +120,7 @@ Partial Public Class FRM_FK03_MAC
                 ' bound needs no such guard, because blank already sorts below any non-blank lower
                 ' bound.
                 strSQL.AppendLine(" LTRIM(D65.JYU_NO) <> '' AND ")
-                strSQL.AppendLine(" D65.JYU_NO <= '" & DateFormatter.Com06_ForSql(txtJyuNo_To.Text.Trim.PadLeft(9), False) & "' AND ")
+                strSQL.AppendLine(" D65.JYU_NO <= '" & Com06.Com06_ForSql(txtJyuNo_To.Text.Trim.PadLeft(9), False) & "' AND ")
             End If
 
             '加工種(CD)
@@ -234,8 +234,8 @@ Partial Public Class FRM_FK03_MAC
                     If Trim(strKeyword) <> "" Then
                         ' The Japanese_CI_AI collation makes the LIKE comparison case- and
                         ' accent-insensitive for each keyword.
-                        strSQL.AppendLine(" ((LOWER(D67.HIN_NM1) LIKE LOWER(N'%" & DateFormatter.Com06_ForSql(Trim(strKeyword), False) & "%') COLLATE Japanese_CI_AI ) " _
-                            & " OR (LOWER(D67.KIKAKU) LIKE LOWER(N'%" & DateFormatter.Com06_ForSql(Trim(strKeyword), False) & "%') COLLATE Japanese_CI_AI )) AND ")
+                        strSQL.AppendLine(" ((LOWER(D67.HIN_NM1) LIKE LOWER(N'%" & Com06.Com06_ForSql(Trim(strKeyword), False) & "%') COLLATE Japanese_CI_AI ) " _
+                            & " OR (LOWER(D67.KIKAKU) LIKE LOWER(N'%" & Com06.Com06_ForSql(Trim(strKeyword), False) & "%') COLLATE Japanese_CI_AI )) AND ")
                     End If
                 Next
                 blnSQL_BD = True
@@ -245,7 +245,7 @@ Partial Public Class FRM_FK03_MAC
             If Trim(txtBikou_Like.Text) <> "" Then
                 ' The remarks text is matched as one whole phrase, not split into words, and uses
                 ' the column's own collation.
-                strSQL.AppendLine(" (LOWER(D67.BIKOU) LIKE LOWER(N'%" & DateFormatter.Com06_ForSql(Trim(txtBikou_Like.Text), False) & "%')) AND ")
+                strSQL.AppendLine(" (LOWER(D67.BIKOU) LIKE LOWER(N'%" & Com06.Com06_ForSql(Trim(txtBikou_Like.Text), False) & "%')) AND ")
                 blnSQL_BD = True
             End If
 
@@ -255,7 +255,7 @@ Partial Public Class FRM_FK03_MAC
             End If
 
             '会社コード
-            strSQL.AppendLine(" D65.KAISYA_CD = '" & AppConfig.gstrKaiCd & "' ")
+            strSQL.AppendLine(" D65.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
             ' Holds only the WHERE body. The history query does not reuse it; it rebuilds the same
             ' conditions with the DR65 and DR67 aliases.
@@ -267,10 +267,10 @@ Partial Public Class FRM_FK03_MAC
             strSQL.Length = 0
             ' A limit of 0 means no TOP clause. When history is included, the limit is applied to
             ' each part and again to the combined result.
-            If AppConfig.gunyDEN_SEARCH_TOP = 0 Then
+            If FK01.gunyDEN_SEARCH_TOP = 0 Then
                 strSQL.AppendLine("SELECT DISTINCT ")
             Else
-                strSQL.AppendLine("SELECT DISTINCT TOP " & AppConfig.gunyDEN_SEARCH_TOP & " ")
+                strSQL.AppendLine("SELECT DISTINCT TOP " & FK01.gunyDEN_SEARCH_TOP & " ")
             End If
             strSQL.AppendLine(" D65.KAISYA_CD, ")
             strSQL.AppendLine(" D65.DATA_NO, ")
@@ -362,10 +362,10 @@ Partial Public Class FRM_FK03_MAC
                 ' 削除データも表示する場合のみ
                 '-------------------------------------
                 strSQL.Length = 0
-                If AppConfig.gunyDEN_SEARCH_TOP = 0 Then
+                If FK01.gunyDEN_SEARCH_TOP = 0 Then
                     strSQL.AppendLine("SELECT DISTINCT ")
                 Else
-                    strSQL.AppendLine("SELECT DISTINCT TOP " & AppConfig.gunyDEN_SEARCH_TOP & " ")
+                    strSQL.AppendLine("SELECT DISTINCT TOP " & FK01.gunyDEN_SEARCH_TOP & " ")
                 End If
 
                 strSQL.AppendLine(" DR65.KAISYA_CD, ")
@@ -504,13 +504,13 @@ Partial Public Class FRM_FK03_MAC
 
                 '受注NO.(FROM)
                 If txtJyuNo_Fr.Text <> "" Then
-                    strSQL.AppendLine(" DR65.JYU_NO >= '" & DateFormatter.Com06_ForSql(txtJyuNo_Fr.Text.Trim.PadLeft(9), False) & "' AND ")
+                    strSQL.AppendLine(" DR65.JYU_NO >= '" & Com06.Com06_ForSql(txtJyuNo_Fr.Text.Trim.PadLeft(9), False) & "' AND ")
                 End If
 
                 '受注NO.(TO)
                 If txtJyuNo_To.Text <> "" Then
                     strSQL.AppendLine(" LTRIM(DR65.JYU_NO) <> '' AND ")
-                    strSQL.AppendLine(" DR65.JYU_NO <= '" & DateFormatter.Com06_ForSql(txtJyuNo_To.Text.Trim.PadLeft(9), False) & "' AND ")
+                    strSQL.AppendLine(" DR65.JYU_NO <= '" & Com06.Com06_ForSql(txtJyuNo_To.Text.Trim.PadLeft(9), False) & "' AND ")
                 End If
 
                 '加工種(CD)
@@ -612,15 +612,15 @@ Partial Public Class FRM_FK03_MAC
                     Dim lstrHinNmLike() As String = Trim(txtHinNm_Like.Text.Replace(Chr(&H8140S), " "c)).Split(" "c)
                     For Each strKeyword As String In lstrHinNmLike
                         If Trim(strKeyword) <> "" Then
-                            strSQL.AppendLine(" ((LOWER(DR67.HIN_NM1) LIKE LOWER(N'%" & DateFormatter.Com06_ForSql(Trim(strKeyword), False) & "%') COLLATE Japanese_CI_AI ) " _
-                                            & " OR (LOWER(DR67.KIKAKU) LIKE LOWER(N'%" & DateFormatter.Com06_ForSql(Trim(strKeyword), False) & "%') COLLATE Japanese_CI_AI )) AND ")
+                            strSQL.AppendLine(" ((LOWER(DR67.HIN_NM1) LIKE LOWER(N'%" & Com06.Com06_ForSql(Trim(strKeyword), False) & "%') COLLATE Japanese_CI_AI ) " _
+                                            & " OR (LOWER(DR67.KIKAKU) LIKE LOWER(N'%" & Com06.Com06_ForSql(Trim(strKeyword), False) & "%') COLLATE Japanese_CI_AI )) AND ")
                         End If
                     Next
                 End If
 
                 '備考(LIKE)
                 If Trim(txtBikou_Like.Text) <> "" Then
-                    strSQL.AppendLine(" (LOWER(DR67.BIKOU) LIKE LOWER(N'%" & DateFormatter.Com06_ForSql(Trim(txtBikou_Like.Text), False) & "%')) AND ")
+                    strSQL.AppendLine(" (LOWER(DR67.BIKOU) LIKE LOWER(N'%" & Com06.Com06_ForSql(Trim(txtBikou_Like.Text), False) & "%')) AND ")
                 End If
 
                 '入力者
@@ -629,7 +629,7 @@ Partial Public Class FRM_FK03_MAC
                 End If
 
                 '会社コード
-                strSQL.AppendLine(" DR65.KAISYA_CD = '" & AppConfig.gstrKaiCd & "' ")
+                strSQL.AppendLine(" DR65.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
                 strSQL_LOG = strSQL.ToString
 
@@ -643,10 +643,10 @@ Partial Public Class FRM_FK03_MAC
             If radLogData_Include.Checked Then
                 '最終SQL文
                 strSQL.Length = 0
-                If AppConfig.gunyDEN_SEARCH_TOP = 0 Then
+                If FK01.gunyDEN_SEARCH_TOP = 0 Then
                     strSQL.AppendLine("SELECT DISTINCT ")
                 Else
-                    strSQL.AppendLine("SELECT DISTINCT TOP " & AppConfig.gunyDEN_SEARCH_TOP & " ")
+                    strSQL.AppendLine("SELECT DISTINCT TOP " & FK01.gunyDEN_SEARCH_TOP & " ")
                 End If
                 ' DISTINCT over the union keeps a live row and a history row of the same slip,
                 ' because their LOG_FL values differ.

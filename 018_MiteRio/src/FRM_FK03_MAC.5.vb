@@ -34,7 +34,6 @@ Partial Public Class FRM_FK03_MAC
 
     End Enum
 
-    Private Const C_MACDSP_EXENAME As String = "SeldaFen_D65S.exe"
 
     '===========================================================================
     ' 機能：モジュール変数定義

@@ -22,6 +22,7 @@ Partial Class FRM_FK03_MAC
 
     'CONSTANT(定数)
     Private Const C_GAMEN_NAME As String = "加工伝票検索"           '画面名
+    Private Const C_NORMAL As Integer = Com01Def.ERR_NORMAL         '正常終了
 
     Private Const C_DISPCOL_WIDTH_MIN As Integer = 5        ''横幅最小値
 

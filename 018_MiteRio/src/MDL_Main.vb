@@ -55,15 +55,15 @@ Module MDL_Main
             Application.SetCompatibleTextRenderingDefault(False)
 
             'プログラムID設定
-            AppConfig.gstrPgID = ProgramId
+            FK01.gstrPgID = ProgramId
 
             '---- AppConfig利用時は必ず呼んでください。
-            If AppConfig.FK01_Initialize(True, stMessage) <> CInt(0) Then
+            If FK01.FK01_Initialize(True, stMessage) <> CInt(0) Then
                 '---- 終了処理(不要)
                 Exit Try
             End If
 
-            AppConfig.FK01_WriteOpeLog("起動", "")
+            FK01.FK01_WriteOpeLog("起動", "")
 
             '画面起動
             Dim frmMain As New PurchaseHistoryForm()
@@ -78,7 +78,7 @@ Module MDL_Main
 
             ' Reached only after the form closes normally; a failed Initialize (Exit Try) or an
             ' exception skips it.
-            AppConfig.FK01_Finalize()
+            FK01.FK01_Finalize()
         Catch exp As System.Exception '文法/実行時エラーのトラップ
             ' Frame 0 is Main itself, so the text names Main, not the method that threw.
             stMessage = exp.Message & vbCrLf & vbCrLf _

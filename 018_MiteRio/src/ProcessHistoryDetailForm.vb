@@ -3,18 +3,18 @@ Public Class ProcessHistoryDetailForm
   Private Sub ProcessHistoryDetailForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
     ' Configured captions replace the designer placeholder text; title N sits beside value N.
-    lblRemarksTitle_1.Text = AppConfig.gstrKAKOU_REMARKS_1_TITLE
-    lblRemarksTitle_2.Text = AppConfig.gstrKAKOU_REMARKS_2_TITLE
-    lblRemarksTitle_3.Text = AppConfig.gstrKAKOU_REMARKS_3_TITLE
-    lblRemarksTitle_4.Text = AppConfig.gstrKAKOU_REMARKS_4_TITLE
-    lblRemarksTitle_5.Text = AppConfig.gstrKAKOU_REMARKS_5_TITLE
-    lblRemarksTitle_6.Text = AppConfig.gstrKAKOU_REMARKS_6_TITLE
-    lblRemarksTitle_7.Text = AppConfig.gstrKAKOU_REMARKS_7_TITLE
-    lblRemarksTitle_8.Text = AppConfig.gstrKAKOU_REMARKS_8_TITLE
-    lblRemarksTitle_9.Text = AppConfig.gstrKAKOU_REMARKS_9_TITLE
-    lblRemarksTitle_10.Text = AppConfig.gstrKAKOU_REMARKS_10_TITLE
-    lblRemarksTitle_11.Text = AppConfig.gstrKAKOU_REMARKS_11_TITLE
-    lblRemarksTitle_12.Text = AppConfig.gstrKAKOU_REMARKS_12_TITLE
+    lblRemarksTitle_1.Text = FK01.gstrKAKOU_REMARKS_1_TITLE
+    lblRemarksTitle_2.Text = FK01.gstrKAKOU_REMARKS_2_TITLE
+    lblRemarksTitle_3.Text = FK01.gstrKAKOU_REMARKS_3_TITLE
+    lblRemarksTitle_4.Text = FK01.gstrKAKOU_REMARKS_4_TITLE
+    lblRemarksTitle_5.Text = FK01.gstrKAKOU_REMARKS_5_TITLE
+    lblRemarksTitle_6.Text = FK01.gstrKAKOU_REMARKS_6_TITLE
+    lblRemarksTitle_7.Text = FK01.gstrKAKOU_REMARKS_7_TITLE
+    lblRemarksTitle_8.Text = FK01.gstrKAKOU_REMARKS_8_TITLE
+    lblRemarksTitle_9.Text = FK01.gstrKAKOU_REMARKS_9_TITLE
+    lblRemarksTitle_10.Text = FK01.gstrKAKOU_REMARKS_10_TITLE
+    lblRemarksTitle_11.Text = FK01.gstrKAKOU_REMARKS_11_TITLE
+    lblRemarksTitle_12.Text = FK01.gstrKAKOU_REMARKS_12_TITLE
 
     ' Read only on Load: the caller must fill g_SyosaiKoumoku before showing the form; later
     ' changes are not shown.

@@ -2,7 +2,7 @@ Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
 
 Partial Public Class PurchaseHistoryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "ヘルパーメソッド"
 
@@ -340,153 +340,153 @@ Partial Public Class PurchaseHistoryForm
                     ' The line number goes in the row header of the block's first row only.
                     spd1_Main.RowHeader.Cells(RowIdx, 0).Value = PI_Bd(i).LINE_NO
 
-                    With .Fld(spd1_Main_Col.GROUP_NO)
+                    With .Fld(FieldId.GROUP_NO)
                         ' Every cell write passes False as its last argument.
                         SpdComm.SetCellValue_Integer(spd1_Main, RowIdx + .Dan, .Retu, PI_Bd(i).GROUP_NO, False)
                     End With
 
-                    With .Fld(spd1_Main_Col.DENKU_RM)
+                    With .Fld(FieldId.DENKU_RM)
                         SpdComm.SetCellValue_String(spd1_Main, RowIdx + .Dan, .Retu, PI_Bd(i).DENKU_RM, False)
                     End With
 
-                    With .Fld(spd1_Main_Col.HIN_CD)
+                    With .Fld(FieldId.HIN_CD)
                         SpdComm.SetCellValue_String(spd1_Main, RowIdx + .Dan, .Retu, PI_Bd(i).HIN_CD, False)
                     End With
 
                     'sunpou1
-                    With .Fld(spd1_Main_Col.SUNPOU_1)
+                    With .Fld(FieldId.SUNPOU_1)
                         SpdComm.SetCellValue_Decimal(spd1_Main, RowIdx + .Dan, .Retu, PI_Bd(i).SUNPOU_1, False)
                     End With
 
                     'sunpou2
-                    With .Fld(spd1_Main_Col.SUNPOU_2)
+                    With .Fld(FieldId.SUNPOU_2)
                         SpdComm.SetCellValue_Decimal(spd1_Main, RowIdx + .Dan, .Retu, PI_Bd(i).SUNPOU_2, False)
                     End With
 
                     'sunpou4
-                    With .Fld(spd1_Main_Col.SUNPOU_4)
+                    With .Fld(FieldId.SUNPOU_4)
                         SpdComm.SetCellValue_Decimal(spd1_Main, RowIdx + .Dan, .Retu, PI_Bd(i).SUNPOU_4, False)
                     End With
 
                     'kousa1_p
-                    With .Fld(spd1_Main_Col.KOUSA_1_P)
+                    With .Fld(FieldId.KOUSA_1_P)
                         SpdComm.SetCellValue_Decimal(spd1_Main, RowIdx + .Dan, .Retu, PI_Bd(i).KOUSA_1_P, False)
                     End With
 
                     'kousa1_n
-                    With .Fld(spd1_Main_Col.KOUSA_1_N)
+                    With .Fld(FieldId.KOUSA_1_N)
                         SpdComm.SetCellValue_Decimal(spd1_Main, RowIdx + .Dan, .Retu, PI_Bd(i).KOUSA_1_N, False)
                     End With
 
                     'kousa2_p
-                    With .Fld(spd1_Main_Col.KOUSA_2_P)
+                    With .Fld(FieldId.KOUSA_2_P)
                         SpdComm.SetCellValue_Decimal(spd1_Main, RowIdx + .Dan, .Retu, PI_Bd(i).KOUSA_2_P, False)
                     End With
 
                     'kousa2_n
-                    With .Fld(spd1_Main_Col.KOUSA_2_N)
+                    With .Fld(FieldId.KOUSA_2_N)
                         SpdComm.SetCellValue_Decimal(spd1_Main, RowIdx + .Dan, .Retu, PI_Bd(i).KOUSA_2_N, False)
                     End With
 
                     'kousa4_p
-                    With .Fld(spd1_Main_Col.KOUSA_4_P)
+                    With .Fld(FieldId.KOUSA_4_P)
                         SpdComm.SetCellValue_Decimal(spd1_Main, RowIdx + .Dan, .Retu, PI_Bd(i).KOUSA_4_P, False)
                     End With
 
                     'kousa4_n
-                    With .Fld(spd1_Main_Col.KOUSA_4_N)
+                    With .Fld(FieldId.KOUSA_4_N)
                         SpdComm.SetCellValue_Decimal(spd1_Main, RowIdx + .Dan, .Retu, PI_Bd(i).KOUSA_4_N, False)
                     End With
 
                     'lotno
-                    With .Fld(spd1_Main_Col.LOT_NO)
+                    With .Fld(FieldId.LOT_NO)
                         SpdComm.SetCellValue_String(spd1_Main, RowIdx + .Dan, .Retu, PI_Bd(i).LOT_NO, False)
                     End With
 
                     'lotno_renban
                     If PI_Bd(i).LOT_RENBAN = 0 Then
-                        With .Fld(spd1_Main_Col.LOT_RENBAN)
+                        With .Fld(FieldId.LOT_RENBAN)
                             SpdComm.SetCellValue_String(spd1_Main, RowIdx + .Dan, .Retu, "", False)
                         End With
                     Else
-                        With .Fld(spd1_Main_Col.LOT_RENBAN)
+                        With .Fld(FieldId.LOT_RENBAN)
                             SpdComm.SetCellValue_String(spd1_Main, RowIdx + .Dan, .Retu, PI_Bd(i).LOT_RENBAN, False)
                         End With
 
                     End If
 
                     'hinnm1
-                    With .Fld(spd1_Main_Col.HIN_NM1)
+                    With .Fld(FieldId.HIN_NM1)
                         SpdComm.SetCellValue_String(spd1_Main, RowIdx + .Dan, .Retu, PI_Bd(i).HIN_NM1, False)
                     End With
 
                     'kikaku
-                    With .Fld(spd1_Main_Col.KIKAKU)
+                    With .Fld(FieldId.KIKAKU)
                         SpdComm.SetCellValue_String(spd1_Main, RowIdx + .Dan, .Retu, PI_Bd(i).KIKAKU, False)
                     End With
 
                     '倉庫コード
-                    If AppConfig.gunyUSE_SOUKO = AppDefinitions.genmKyokaKbn.Ari Then
+                    If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                         ' Warehouse code and name are written only when gunyUSE_SOUKO is Ari.
                         ' Otherwise those cells keep their previous content.
-                        With .Fld(spd1_Main_Col.SOUKO_CD)
+                        With .Fld(FieldId.SOUKO_CD)
                             SpdComm.SetCellValue_String(spd1_Main, RowIdx + .Dan, .Retu, PI_Bd(i).SOUKO_CD, False)
                         End With
 
                         'sokorm
-                        With .Fld(spd1_Main_Col.SOUKO_RM)
+                        With .Fld(FieldId.SOUKO_RM)
                             SpdComm.SetCellValue_String(spd1_Main, RowIdx + .Dan, .Retu, PI_Bd(i).SOUKO_RM, False)
                         End With
                     End If
 
                     'insu
-                    With .Fld(spd1_Main_Col.INSU)
+                    With .Fld(FieldId.INSU)
                         SpdComm.SetCellValue_Decimal(spd1_Main, RowIdx + .Dan, .Retu, PI_Bd(i).INSU, False)
                     End With
 
                     'sun_tani_nm
-                    With .Fld(spd1_Main_Col.SUR_TANI_NM)
+                    With .Fld(FieldId.SUR_TANI_NM)
                         SpdComm.SetCellValue_String(spd1_Main, RowIdx + .Dan, .Retu, PI_Bd(i).SUR_TANI_NM, False)
                     End With
 
                     'jur
-                    With .Fld(spd1_Main_Col.JUR)
+                    With .Fld(FieldId.JUR)
                         SpdComm.SetCellValue_Decimal(spd1_Main, RowIdx + .Dan, .Retu, PI_Bd(i).JUR, False)
                     End With
 
                     'gtanka_kbn
-                    With .Fld(spd1_Main_Col.G_TANKA_KBN)
+                    With .Fld(FieldId.G_TANKA_KBN)
                         SpdComm.SetCellValue_String(spd1_Main, RowIdx + .Dan, .Retu, PI_Bd(i).G_TANKA_KBN, False)
                     End With
 
                     'gentanka_fix
-                    With .Fld(spd1_Main_Col.GENTANKA_F)
+                    With .Fld(FieldId.GENTANKA)
                         ' The unit cost and cost from the line go into the GENTANKA_F and GENKA_F
                         ' columns.
                         SpdComm.SetCellValue_Decimal(spd1_Main, RowIdx + .Dan, .Retu, PI_Bd(i).GENTANKA, False)
                     End With
 
                     'genka_fix
-                    With .Fld(spd1_Main_Col.GENKA_F)
+                    With .Fld(FieldId.GENKA)
                         SpdComm.SetCellValue_Decimal(spd1_Main, RowIdx + .Dan, .Retu, PI_Bd(i).GENKA, False)
                     End With
 
                     'bikou
-                    With .Fld(spd1_Main_Col.BIKOU)
+                    With .Fld(FieldId.BIKOU)
                         SpdComm.SetCellValue_String(spd1_Main, RowIdx + .Dan, .Retu, PI_Bd(i).BIKOU, False)
                     End With
 
                     'tani_jur
-                    With .Fld(spd1_Main_Col.TANI_JUR)
+                    With .Fld(FieldId.TANI_JUR)
                         SpdComm.SetCellValue_Decimal(spd1_Main, RowIdx + .Dan, .Retu, PI_Bd(i).TANI_JUR, False)
                     End With
 
                     'jyuno
-                    With .Fld(spd1_Main_Col.JYU_NO)
+                    With .Fld(FieldId.JYU_NO)
                         SpdComm.SetCellValue_String(spd1_Main, RowIdx + .Dan, .Retu, PI_Bd(i).JYU_NO, False)
                     End With
                     'jline_no
-                    With .Fld(spd1_Main_Col.JLINE_NO)
+                    With .Fld(FieldId.JLINE_NO)
                         SpdComm.SetCellValue_String(spd1_Main, RowIdx + .Dan, .Retu, PI_Bd(i).JLINE_NO, False)
                     End With
                 Next

@@ -3,7 +3,7 @@ Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
 
 Partial Public Class PurchaseHistoryForm
-    Inherits MiteRio.CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "定数定義"
     Private Enum MyMode
@@ -132,13 +132,13 @@ Partial Public Class PurchaseHistoryForm
         Dim SIRSK_CD As String
         Dim SIRSK_NM1 As String
         Dim SIRSK_NM2 As String
-        Dim KAKOU_FL As AppDefinitions.genmMacFl
+        Dim KAKOU_FL As FKDef.genmMacFl
         Dim DEN_YMD As String
         Dim KAKOUSYU_CD As String
         Dim KAKOUSYU_NM As String
         Dim NOUKI_YMD As String
         Dim KANRYO_YMD As String
-        Dim SCRAP_FL As AppDefinitions.genmScrapFl
+        Dim SCRAP_FL As FKDef.genmScrapFl
         Dim TAN_CD As String
         Dim TAN_RM As String
         Dim JIGYOU_RM As String
@@ -163,7 +163,7 @@ Partial Public Class PurchaseHistoryForm
         Dim SCRAP_JUR As Decimal
         Dim SCRAP_GENTANKA As Decimal
         Dim SCRAP_GENKA As Decimal
-        Dim LOG_FL As AppDefinitions.genmLogKbn
+        Dim LOG_FL As FKDef.genmLogKbn
         Dim MNT_PG_ID As String
         Dim MNT_PC_NM As String
         Dim MNT_YMD As String

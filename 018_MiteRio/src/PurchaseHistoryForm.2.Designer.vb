@@ -1,5 +1,5 @@
 Partial Class PurchaseHistoryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '''<summary>
     '''デザイナーサポートに必要なメソッドです。コードエディターで変更しないでください。

@@ -4,7 +4,7 @@ Imports GrapeCity.Win.Input
 Imports GrapeCity.Win.Input.Fields
 
 Partial Public Class PurchaseHistoryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "定数宣言"
 

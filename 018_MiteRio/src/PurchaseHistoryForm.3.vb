@@ -1,5 +1,5 @@
 Partial Public Class PurchaseHistoryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "フォームレベル変数"
 
@@ -21,7 +21,7 @@ Partial Public Class PurchaseHistoryForm
 
         Try
             'プログラムＩＤ更新
-            If AppConfig.FK01_UpdateActivePG(AppConfig.gstrPgID, Me.Handle, strErrMsg) < 0 Then
+            If FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, strErrMsg) < 0 Then
                 ' Exit Try jumps straight to Finally. flgSts is still False there, so the form
                 ' enters InitErr mode.
                 Exit Try
@@ -49,7 +49,7 @@ Partial Public Class PurchaseHistoryForm
             End If
 
             'ウィンドウ状態復元
-            If IniFileModule.Com05_IniGet(AppConfig.gstrMyPgIniFullPath, Me.Name, "WindowState", strVal) = 0 Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strVal) = 0 Then
 
                 If IsNumeric(strVal) = True Then
 
@@ -64,7 +64,7 @@ Partial Public Class PurchaseHistoryForm
                         Case Else
 
                             'メインフォームの位置復元
-                            If IniFileModule.Com05_IniGet(AppConfig.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strVal) = 0 Then
+                            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strVal) = 0 Then
                                 ' Each bound is restored on its own. A missing or non-numeric
                                 ' value keeps the designer value for that bound only.
                                 If IsNumeric(strVal) = True Then
@@ -72,20 +72,20 @@ Partial Public Class PurchaseHistoryForm
                                 End If
                             End If
 
-                            If IniFileModule.Com05_IniGet(AppConfig.gstrMyPgIniFullPath, Me.Name, "GamenTop", strVal) = 0 Then
+                            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strVal) = 0 Then
                                 If IsNumeric(strVal) = True Then
                                     Me.Top = CInt(strVal)
                                 End If
                             End If
 
                             'メインフォームの幅と高さを復元
-                            If IniFileModule.Com05_IniGet(AppConfig.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strVal) = 0 Then
+                            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strVal) = 0 Then
                                 If IsNumeric(strVal) = True Then
                                     Me.Width = CInt(strVal)
                                 End If
                             End If
 
-                            If IniFileModule.Com05_IniGet(AppConfig.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strVal) = 0 Then
+                            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strVal) = 0 Then
                                 If IsNumeric(strVal) = True Then
                                     Me.Height = CInt(strVal)
                                 End If
@@ -116,7 +116,13 @@ Partial Public Class PurchaseHistoryForm
 
 
             '制御項目設定-------------------------------------
-            Call SubModeKeyInp()               '入力モードへ移行
+            ' 起動引数(呼出元ハンドル, データNo)付きで呼ばれた時はクイック表示、それ以外は伝票No入力
+            If FK01.gstrAddParam.Length >= 3 AndAlso IsNumeric(FK01.gstrAddParam(2)) Then
+                If IsNumeric(FK01.gstrAddParam(1)) Then m_Yobidasimoto_Handle = CInt(FK01.gstrAddParam(1))
+                Call SubModeQuickDsp(CInt(FK01.gstrAddParam(2)))
+            Else
+                Call SubModeKeyInp()               '入力モードへ移行
+            End If
 
 
             '終了処理-----------------------------------------
@@ -223,22 +229,22 @@ Partial Public Class PurchaseHistoryForm
             Call FK03Mac.EndSansyo()
 
             'ログ出力
-            Call AppConfig.FK01_WriteOpeLog("終了", "")
+            Call FK01.FK01_WriteOpeLog("終了", "")
 
             'ウィンドウ状態保存
-            Call IniFileModule.Com05_IniSet(AppConfig.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))
 
             'メインフォームの位置保存
-            Call IniFileModule.Com05_IniSet(AppConfig.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
-            Call IniFileModule.Com05_IniSet(AppConfig.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
 
             'メインフォームの幅と高さを保存
-            Call IniFileModule.Com05_IniSet(AppConfig.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
-            Call IniFileModule.Com05_IniSet(AppConfig.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
 
             ' Zero means no caller window handle is held, and nothing is brought forward.
             If m_Yobidasimoto_Handle <> 0 Then
-                Call AppConfig.FK01_FncToTopGamenEx(CType(m_Yobidasimoto_Handle, IntPtr), "")
+                Call FK01.FK01_FncToTopGamenEx(CType(m_Yobidasimoto_Handle, IntPtr), "")
             End If
         Catch ex As Exception
         End Try
@@ -275,7 +281,7 @@ Partial Public Class PurchaseHistoryForm
     End Sub
     Private Sub NrmCtl_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles btnSyosai.KeyDown
         'ドロップダウン可（かつ現在ドロップダウンしていない）場合は SelectNextControl はコントロールに処理させる
-        If ControlDefinitions.GetCustomControlIsDroppedDown(sender) = True Then
+        If CtlDef.GetCustomControlIsDroppedDown(sender) = True Then
             Exit Sub
         End If
 
@@ -330,7 +336,7 @@ Partial Public Class PurchaseHistoryForm
                 If Trim(txtDenNo.Text) = "" Then
 
                     Dim nRtnEnter As Integer = FK03Mac.ShowSansyo(Me, colDenpyoLst, FK03Mac.genmFK03InitialCond_KakouFl.Any, False, False, FK03Mac.genmFK03MacInitialCond_LogData.Include)
-                    Call AppConfig.FK01_FncToTopGamen(Me.Handle, "")
+                    Call FK01.FK01_FncToTopGamen(Me.Handle, "")
 
                     If nRtnEnter = 0 Then
                         ' Entry 0 is read only when the reference view returns 0, so that result
@@ -373,7 +379,7 @@ Partial Public Class PurchaseHistoryForm
 
                 '参照ビュー呼出
                 Dim nRtn As Integer = FK03Mac.ShowSansyo(Me, colDenpyoLst, FK03Mac.genmFK03InitialCond_KakouFl.Any, False, False, FK03Mac.genmFK03MacInitialCond_LogData.Include)
-                Call AppConfig.FK01_FncToTopGamen(Me.Handle, "")
+                Call FK01.FK01_FncToTopGamen(Me.Handle, "")
 
                 If nRtn = 0 Then
 
@@ -524,10 +530,10 @@ Partial Public Class PurchaseHistoryForm
 
 #Region "その他コントロールイベント処理"
 
-    Private Sub spd1_EnabledChanged(sender As Object, e As System.EventArgs) Handles spd1.EnabledChanged
+    Private Sub spd1_EnabledChanged(sender As Object, e As System.EventArgs) Handles Spread.EnabledChanged
 
     End Sub
-    Private Sub spd1_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles spd1.GotFocus
+    Private Sub spd1_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles Spread.GotFocus
         Call ShowSetumei(DirectCast(sender, Control).Name, -1, -1)
     End Sub
 #End Region

@@ -11,7 +11,7 @@ Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.Model
 
 Partial Public Class PurchaseHistoryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "ﾌｫｰﾑ初期処理(SetControlProperty)に属するｺｰﾄﾞ"
 

@@ -7,7 +7,7 @@ Imports FarPoint.Win
 Imports FarPoint.Win.Spread
 
 Partial Public Class PurchaseHistoryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '共通｢スプレッドベース｣に追加定義されるスタイルは以下の通り。(-> SpdMakeNamedStyle)
 
@@ -500,7 +500,7 @@ Partial Public Class PurchaseHistoryForm
             ' The list is left empty, so SetShortcuts receives a zero-length array.
             cnvShortCuts.Clear()
 
-            Call ControlDefinitions.SetShortcuts(Me, GcShortcut1, cnvShortCuts.ToArray, False)
+            Call CtlDef.SetShortcuts(Me, GcShortcut1, cnvShortCuts.ToArray, False)
 
             SetShortcutsAll = 0
 
@@ -539,7 +539,7 @@ Partial Public Class PurchaseHistoryForm
 
             ' Fields 0 and 1 share column 0 on rows 0 and 1. Hiding both empties that column,
             ' so SpdInitialize hides it, provided this runs before SpdInitialize.
-            If gunyLOT_YOUHI <> AppDefinitions.genmLotYouhi.Need Then
+            If gunyLOT_YOUHI <> FKDef.genmLotYouhi.Need Then
 
                 '製造ロット
                 With m_SpdInfo.Fld(0)
@@ -603,7 +603,7 @@ Partial Public Class PurchaseHistoryForm
             End With
 
             '倉庫
-            If gunyUSE_SOUKO <> AppDefinitions.genmKyokaKbn.Ari Then
+            If gunyUSE_SOUKO <> FKDef.genmKyokaKbn.Ari Then
 
                 ' IsSkip is not set here because SetSpdInfo already sets it True for every
                 ' field.

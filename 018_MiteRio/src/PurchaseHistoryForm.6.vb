@@ -4,7 +4,7 @@ Imports GrapeCity.Win.Editors
 Imports GrapeCity.Win.Editors.Fields
 
 Partial Public Class PurchaseHistoryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 
 #Region "サブプロシージャ"
@@ -539,7 +539,7 @@ Partial Public Class PurchaseHistoryForm
                 g_SyosaiKoumoku.KakouSyosai_Remarks_10 = .REMARKS_10
                 g_SyosaiKoumoku.KakouSyosai_Remarks_11 = .REMARKS_11
                 g_SyosaiKoumoku.KakouSyosai_Remarks_12 = .REMARKS_12
-                g_SyosaiKoumoku.KakouSyosai_Hd_Bikou = .HD_BIKOU
+                g_SyosaiKoumoku.HeaderNote = .HD_BIKOU
 
                 ' GetLength runs before bInputData is read, and that order is kept here.
                 g_SyosaiKoumoku.GetLength()
@@ -579,7 +579,7 @@ Partial Public Class PurchaseHistoryForm
             With m_Rireki(0)
 
                 ' The notice is shown only when this record was logged as a deletion.
-                lblNotice.Visible = .LOG_FL = AppDefinitions.genmLogKbn.Delete
+                lblNotice.Visible = .LOG_FL = FKDef.genmLogKbn.Delete
 
                 SetNumericLabelText(lblZaiInsuSum, .ZAI_INSU_Sum)       '材料・インスウ
                 SetNumericLabelText(lblZaiJurSum, .ZAI_JUR_Sum)         '材料・重量
@@ -804,7 +804,7 @@ Partial Public Class PurchaseHistoryForm
             m_nRirekiPos = m_Rireki.Count - 1
 
             '加工先マスター取得
-            iSts = m_clsSirsk.GetOneSirsk(Me.m_Rireki(m_nRirekiPos).SIRSK_CD, PO_ErrMsg, MasterDefs.defFindSiyoKbn.All)
+            iSts = m_clsSirsk.GetOneSirsk(Me.m_Rireki(m_nRirekiPos).SIRSK_CD, PO_ErrMsg, MstDef.defFindSiyoKbn.All)
             ' Code 15 means no supplier master row. The master is blanked and the check still
             ' succeeds, so history stays viewable for a code with no master. Any other nonzero
             ' code is an error.
@@ -874,7 +874,7 @@ Partial Public Class PurchaseHistoryForm
             m_nRirekiPos = 0
 
             '加工先マスター取得
-            iSts = m_clsSirsk.GetOneSirsk(Me.m_Rireki(m_nRirekiPos).SIRSK_CD, PO_ErrMsg, MasterDefs.defFindSiyoKbn.All)
+            iSts = m_clsSirsk.GetOneSirsk(Me.m_Rireki(m_nRirekiPos).SIRSK_CD, PO_ErrMsg, MstDef.defFindSiyoKbn.All)
             If iSts = 0 Then
                 m_Sirsk = m_clsSirsk.myData
             ElseIf iSts = 15 Then

@@ -4,7 +4,7 @@ Imports FarPoint.Win
 
 
 Partial Public Class PurchaseHistoryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '============================================================================
     '   Class変数定義

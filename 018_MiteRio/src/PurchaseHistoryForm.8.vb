@@ -4,7 +4,7 @@ Imports FarPoint.Win.Spread.CellType
 Imports GrapeCity.Win.Editors
 
 Partial Public Class PurchaseHistoryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 #Region "DB項目構造体宣言"
 
     ''' <summary>
@@ -26,13 +26,13 @@ Partial Public Class PurchaseHistoryForm
         PO_Struct.SIRSK_NM2 = CStr(PI_dr("SIRSK_NM2"))                              '仕入先名2
         ' CType to an enum does not check the range, so a stored number outside the listed values
         ' is kept as it is.
-        PO_Struct.KAKOU_FL = CType(PI_dr("KAKOU_FL"), AppDefinitions.genmMacFl)     '加工賃（0:仕入,1: 発注,2:加工賃）
+        PO_Struct.KAKOU_FL = CType(PI_dr("KAKOU_FL"), FKDef.genmMacFl)     '加工賃（0:仕入,1: 発注,2:加工賃）
         PO_Struct.DEN_YMD = CStr(PI_dr("DEN_YMD")).Trim()                           '伝票日付
         PO_Struct.KAKOUSYU_CD = CStr(PI_dr("KAKOUSYU_CD")).Trim()                   '加工種コード
         PO_Struct.KAKOUSYU_NM = CStr(PI_dr("KAKOUSYU_NM"))                          '加工種
         PO_Struct.NOUKI_YMD = CStr(PI_dr("NOUKI_YMD")).Trim()                       '納期
         PO_Struct.KANRYO_YMD = CStr(PI_dr("KANRYO_YMD")).Trim()                     '完了日
-        PO_Struct.SCRAP_FL = CType(PI_dr("SCRAP_FL"), AppDefinitions.genmScrapFl)   'スクラップ（0:未処理,1:スクラップ済）
+        PO_Struct.SCRAP_FL = CType(PI_dr("SCRAP_FL"), FKDef.genmScrapFl)   'スクラップ（0:未処理,1:スクラップ済）
         ' CBool turns any non-zero number into True.
         PO_Struct.SCRAPJUR_GENKA_PLUS = CBool(PI_dr("SCRAPJUR_GENKA_PLUS"))         'スクラップ重量・原価プラス
         PO_Struct.TAN_CD = CStr(PI_dr("TAN_CD")).Trim()                             '担当者コード
@@ -58,7 +58,7 @@ Partial Public Class PurchaseHistoryForm
         PO_Struct.SCRAP_JUR = CDec(PI_dr("SCRAP_JUR"))                              'スクラップ重量
         PO_Struct.SCRAP_GENTANKA = CDec(PI_dr("SCRAP_GENTANKA"))                    'スクラップ単価
         PO_Struct.SCRAP_GENKA = CDec(PI_dr("SCRAP_GENKA"))                          'スクラップ原価
-        PO_Struct.LOG_FL = CType(PI_dr("LOG_FL"), AppDefinitions.genmLogKbn)        'ログファイル(1:追加,2:訂正,3:削除)
+        PO_Struct.LOG_FL = CType(PI_dr("LOG_FL"), FKDef.genmLogKbn)        'ログファイル(1:追加,2:訂正,3:削除)
         PO_Struct.MNT_PG_ID = CStr(PI_dr("MNT_PG_ID")).Trim()                       '最終メンテナンスPG
         PO_Struct.MNT_PC_NM = CStr(PI_dr("MNT_PC_NM")).Trim()                       '最終メンテナンスPC名
         ' Formatting with the invariant culture keeps "/" and ":" as the literal separators

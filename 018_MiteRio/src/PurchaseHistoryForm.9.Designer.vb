@@ -1,5 +1,5 @@
 Partial Class PurchaseHistoryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     Friend WithEvents MaintenancePcNameLabel As Label
     Friend WithEvents chkScrapFl As Ctl_ColorCheck

@@ -2,7 +2,7 @@ Imports GrapeCity.Win.Editors
 Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
 Partial Public Class PurchaseHistoryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 
     '**************************************************************************************
@@ -220,11 +220,11 @@ Step_True:
                     radKakouFl_Jisseki.Checked = True
                 End If
 
-                SlipDateLabel.Text = DateFormatter.ToYMDFormat(.DEN_YMD, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD)
+                SlipDateLabel.Text = Com06.ToYMDFormat(.DEN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
                 ProcessCodeLabel.Text = .KAKOUSYU_CD
                 ProcessNameLabel.Text = .KAKOUSYU_NM
-                ProcessDeliveryLabel.Text = DateFormatter.ToYMDFormat(.NOUKI_YMD, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD)
-                FinishDateLabel.Text = DateFormatter.ToYMDFormat(.KANRYO_YMD, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD)
+                ProcessDeliveryLabel.Text = Com06.ToYMDFormat(.NOUKI_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
+                FinishDateLabel.Text = Com06.ToYMDFormat(.KANRYO_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
                 ' CBool treats any non-zero value as checked.
                 chkScrapFl.Checked = CBool(.SCRAP_FL)
                 chkScrapJurGenkaPlus.Checked = .SCRAPJUR_GENKA_PLUS
@@ -248,14 +248,14 @@ Step_True:
                 g_SyosaiKoumoku.KakouSyosai_Remarks_10 = .REMARKS_10
                 g_SyosaiKoumoku.KakouSyosai_Remarks_11 = .REMARKS_11
                 g_SyosaiKoumoku.KakouSyosai_Remarks_12 = .REMARKS_12
-                g_SyosaiKoumoku.KakouSyosai_Hd_Bikou = .HD_BIKOU
+                g_SyosaiKoumoku.HeaderNote = .HD_BIKOU
                 ' Must run after all remarks and the header memo are assigned. The button colour
                 ' below follows the bInputData value it leaves.
                 g_SyosaiKoumoku.GetLength()
                 If g_SyosaiKoumoku.bInputData = False Then
-                    btnSyosai.BackColor = ControlDefinitions.btnColorMemoOff
+                    btnSyosai.BackColor = CtlDef.btnColorMemoOff
                 Else
-                    btnSyosai.BackColor = ControlDefinitions.btnColorMemoOn
+                    btnSyosai.BackColor = CtlDef.btnColorMemoOn
                 End If
 
             End With
@@ -267,9 +267,9 @@ Step_True:
             If SetZaiFromList(m_Rireki(m_nRirekiPos).Zai, PO_ErrMsg) <> 0 Then GoTo Step_True
             If SetSpdFromList(m_Rireki(m_nRirekiPos).Bd, PO_ErrMsg) <> 0 Then GoTo Step_True
 
-            With m_Rireki(0)
+            With m_Rireki(m_nRirekiPos)
 
-                lblNotice.Visible = (.LOG_FL = AppDefinitions.genmLogKbn.Delete)
+                lblNotice.Visible = (.LOG_FL = FKDef.genmLogKbn.Delete)
 
                 SetNumericLabelText(lblZaiInsuSum, .ZAI_INSU_Sum)
                 SetNumericLabelText(lblZaiJurSum, .ZAI_JUR_Sum)
@@ -286,13 +286,13 @@ Step_True:
             MaintenanceDateLabel.Text = m_Rireki(m_nRirekiPos).MNT_YMD
             With lblLogFl
                 Select Case m_Rireki(m_nRirekiPos).LOG_FL
-                    Case AppDefinitions.genmLogKbn.Insert
+                    Case FKDef.genmLogKbn.Insert
                         .Text = "新規"
                         .ForeColor = Color.Green
-                    Case AppDefinitions.genmLogKbn.Update
+                    Case FKDef.genmLogKbn.Update
                         .Text = "修正後"
                         .ForeColor = Color.Blue
-                    Case AppDefinitions.genmLogKbn.Delete
+                    Case FKDef.genmLogKbn.Delete
                         .Text = "削除前"
                         .ForeColor = Color.Red
                     ' Select Case takes the first matching Case. If any of the enum members above

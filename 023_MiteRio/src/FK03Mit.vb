@@ -219,6 +219,8 @@ Public Module FK03Mit
 
             'フォームの表示
             m_SansyoForm.ShowDialog(PI_OwnerForm)
+            'Mono: 隠して閉じたダイアログの後も呼び出し元の画面を使えるようにする
+            PI_OwnerForm.Enabled = True
 
             '選択データのセット
             If m_SansyoInfo.IsSelected Then

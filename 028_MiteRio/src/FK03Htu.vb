@@ -275,6 +275,8 @@ Public Module FK03Htu
 
             'フォーム表示-----+
             m_SansyoForm.ShowDialog(PI_OwnerForm)        '   |
+            'Mono: 隠して閉じたダイアログの後も呼び出し元の画面を使えるようにする
+            PI_OwnerForm.Enabled = True
             '               |
             '               ↓
 

@@ -271,6 +271,8 @@ Public Module FK03Sir
             End If
 
             m_SansyoForm.ShowDialog(PI_OwnerForm)
+            'Mono: 隠して閉じたダイアログの後も呼び出し元の画面を使えるようにする
+            PI_OwnerForm.Enabled = True
 
             If m_SansyoInfo.IsSelected Then
                 ' Because the parameter is ByRef, this replaces the caller's list with the

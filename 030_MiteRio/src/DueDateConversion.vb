@@ -1,9 +1,9 @@
 Public Class DueDateConversion
     Const C_CLASS_NAME As String = "CLS_M80_001"
 
-    Public Db As DbAccess
+    Public Db As Com01
 
-    Public Sub New(ByRef PI_Com01 As DbAccess)
+    Public Sub New(ByRef PI_Com01 As Com01)
         '-----------------------------------------------------------------------
         '機能：ｺﾝｽﾄﾗｸﾀ
         '引数：PI_Com01             :Com01クラス
@@ -209,7 +209,7 @@ Public Class DueDateConversion
         If PI_KijituMae <> "" Then
             strSQL = strSQL & " KIJI.KIJITU_MAE = '" & FncEscSql(PI_KijituMae) & "' AND "
         End If
-        strSQL = strSQL & " KIJI.KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' "
+        strSQL = strSQL & " KIJI.KAISYA_CD = '" & FK01.gstrKaiCd & "' "
         strSQL = strSQL & "ORDER BY KIJI.KIJITU_MAE ASC "
 
         Return strSQL
@@ -327,19 +327,19 @@ Public Class DueDateConversion
             strSql = strSql & " CNTER "
             strSql = strSql & ") VALUES ("
 
-            strSql = strSql & "'" & AppGlobals.gstrKaiCd & "', "
+            strSql = strSql & "'" & FK01.gstrKaiCd & "', "
             strSql = strSql & "'" & FncEscSql(CType(PI_AddStruct.KIJITU_MAE, String)) & "', "
             strSql = strSql & "'" & FncEscSql(CType(PI_AddStruct.KIJITU_ATO, String)) & "', "
             If CType(PI_AddStruct.TRK_YMD, String) <> "" Then
                 strSql = strSql & "'" & FncEscSql(CType(PI_AddStruct.TRK_YMD, String)) & "', "
             Else
-                strSql = strSql & " '" & AppGlobals.gcnnMain.GetSvrTime(False) & "', "
+                strSql = strSql & " '" & FK01.gcnnMain.GetSvrTime(False) & "', "
             End If
 
             If CType(PI_AddStruct.MNT_YMD, String) <> "" Then
                 strSql = strSql & "'" & FncEscSql(CType(PI_AddStruct.MNT_YMD, String)) & "', "
             Else
-                strSql = strSql & " '" & AppGlobals.gcnnMain.GetSvrTime(False) & "', "
+                strSql = strSql & " '" & FK01.gcnnMain.GetSvrTime(False) & "', "
             End If
             strSql = strSql & "'" & FncEscSql(CType(PI_AddStruct.INPMAN, String)) & "', "
             strSql = strSql & "0 "
@@ -446,7 +446,7 @@ Public Class DueDateConversion
             If CType(PI_UpdStruct.MNT_YMD, String) <> "" Then
                 strSql = strSql & " MNT_YMD = '" & FncEscSql(CType(PI_UpdStruct.MNT_YMD, String)) & "', "
             Else
-                strSql = strSql & " MNT_YMD = '" & AppGlobals.gcnnMain.GetSvrTime(False) & "',"
+                strSql = strSql & " MNT_YMD = '" & FK01.gcnnMain.GetSvrTime(False) & "',"
             End If
 
             strSql = strSql & " INPMAN = '" & FncEscSql(CType(PI_UpdStruct.INPMAN, String)) & "', "
@@ -456,7 +456,7 @@ Public Class DueDateConversion
 
             strSql = strSql & "WHERE "
             strSql = strSql & " KIJITU_MAE = '" & FncEscSql(CType(PI_UpdStruct.KIJITU_MAE, String)) & "' AND "
-            strSql = strSql & " KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' "
+            strSql = strSql & " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
             'トランザクション処理フラグがたっている場合はトランザクション開始
             If PI_CanCommit = True Then
@@ -538,7 +538,7 @@ Public Class DueDateConversion
             strSql = strSql & "WHERE "
 
             strSql = strSql & " KIJITU_MAE = '" & FncEscSql(CType(PI_KijituMae, String)) & "' AND "
-            strSql = strSql & " KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' "
+            strSql = strSql & " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
             'トランザクション処理フラグがたっている場合はトランザクション開始
             If PI_CanCommit = True Then
@@ -616,7 +616,7 @@ Public Class DueDateConversion
             strSql = "SELECT CNTER FROM M80_KIJITU WITH (UPDLOCK) "
             strSql = strSql & "WHERE "
             strSql = strSql & " KIJITU_MAE = '" & FncEscSql(PI_KijituMae) & "' AND "
-            strSql = strSql & " KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' "
+            strSql = strSql & " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
             TmpDs = New DataSet
             Com01RtnCd = Db.ExecuteAdapter(strSql, TmpDs, "")
             Select Case Com01RtnCd

@@ -44,17 +44,17 @@ Module MDL_M80_Main
 
             Application.EnableVisualStyles()
             Application.SetCompatibleTextRenderingDefault(False)
-            AppGlobals.gstrPgID = C_PG_ID
+            FK01.gstrPgID = C_PG_ID
 
             '共通部初期処理
-            wErr = AppGlobals.FK01_Initialize(True, wErrMsg)
+            wErr = FK01.FK01_Initialize(True, wErrMsg)
             ' Finally still shows any message from wErrMsg.
             If (wErr <> 0) Then
                 Exit Sub
             End If
 
             'オペレーションログ書き込み　起動
-            AppGlobals.FK01_WriteOpeLog("起動", "")
+            FK01.FK01_WriteOpeLog("起動", "")
 
             'フォーム定義
             Dim frm_M80_001 As FRM_M80_001 = New FRM_M80_001
@@ -65,7 +65,7 @@ Module MDL_M80_Main
                 Application.Run(frm_M80_001)
             End If
 
-            AppGlobals.FK01_Finalize()
+            FK01.FK01_Finalize()
 
         Catch ex As Exception
             ' Frame 0 is Main itself, not the method that threw.

@@ -185,7 +185,7 @@ Public Class FRM_DL62_001
             If FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, strBuff) < 0 Then Return
 
             'グリッドショートカットキーの設定
-            ControlDefaults.SetShortcuts(Me, GcShortcut1, Nothing, True)
+            CtlDef.SetShortcuts(Me, GcShortcut1, Nothing, True)
 
             '即伝フォーカスを合わせるコントロールを制御を追加
             If FK01.gstrAddParam.Length > 3 AndAlso FK01.gstrAddParam(2) = "生産即伝" Then
@@ -249,7 +249,7 @@ Public Class FRM_DL62_001
     Private Sub FRM_DL62_001_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
 
         'メニュー処理中の場合
-        If Not ControlDefaults.GetCustomControlIsDroppedDown(Me.ActiveControl) Then
+        If Not CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) Then
             If Me.Enabled = True Then
 
                 Select Case e.KeyCode
@@ -960,7 +960,7 @@ Public Class FRM_DL62_001
                 '得意先
                 CType(Doc.GetObject("ob_JYU_TOKSK_NM"), bpac.IObject).Text =
                     CStr(MDL_DL62_Main.m_dtPrintOn.Rows(intCnt)("JYU_TOKSK_NM1")).Trim &
-                    CStr(MDL_DL62_Main.m_dtPrintOn.Rows(intCnt)("JYU_TOKSK_NM1")).Trim
+                    CStr(MDL_DL62_Main.m_dtPrintOn.Rows(intCnt)("JYU_TOKSK_NM2")).Trim
                 '員数
                 If CDec(MDL_DL62_Main.m_dtPrintOn.Rows(intCnt)("JYU_INSU")) <> 0 Then
                     CType(Doc.GetObject("ob_INSU_TITLE"), bpac.IObject).Text = "員数"
@@ -1211,7 +1211,7 @@ Public Class FRM_DL62_001
                 '無ければ正式名称のデフォルトプリンター
                 Dim strWanPrinterNm As String = Com03.Com03_CheckWanPrinter(strDefPrinterNm, "", False)
 
-                Dim strPrinterNameList() As String = ComboSetupModule.FK04_GetPrinter(strFoundPrinter)
+                Dim strPrinterNameList() As String = FK04.FK04_GetPrinter(strFoundPrinter)
 
 
                 Dim intCnt As Integer
@@ -1220,10 +1220,10 @@ Public Class FRM_DL62_001
                 Next
 
                 If strWanPrinterNm <> "" Then
-                    ComboSetupModule.FK04_GetComboSelectIndex(cboPrinter, strWanPrinterNm, True, 0, 1)
+                    FK04.FK04_GetComboSelectIndex(cboPrinter, strWanPrinterNm, True, 0, 1)
                 Else
 
-                    ComboSetupModule.FK04_GetComboSelectIndex(cboPrinter, strFoundPrinter, True, 0, 1)
+                    FK04.FK04_GetComboSelectIndex(cboPrinter, strFoundPrinter, True, 0, 1)
 
                     ' Falling back to the first entry happens only on the second path. An INI
                     ' printer that cannot be selected gets no fallback.

@@ -29,12 +29,12 @@ Public Class ProductionLabelDetailForm
 
         Try
             'ショートカットキー
-            ControlDefaults.SetShortcuts(Me, GcShortcut1, Nothing, True)
+            CtlDef.SetShortcuts(Me, GcShortcut1, Nothing, True)
             '------------------------------------------------'
             'コンボボックスの設定
             '------------------------------------------------'
             '事業所コンボのセット
-            ComboSetupModule.FK04_SetCombo_Jigyou(True, strMsg, cboJigyou)
+            FK04.FK04_SetCombo_Jigyou(True, strMsg, cboJigyou)
 
             ' On failure InitControl has already put its message in strMsg. Exit Sub still runs
             ' the Finally block, which shows that message and sets Abort.
@@ -71,7 +71,7 @@ Public Class ProductionLabelDetailForm
     Private Sub ProductionLabelDetailForm_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         ' KeyPreview sends keys here first. While a dropdown is open, F5 and Esc are left to the
         ' dropdown instead of closing the dialog.
-        If ControlDefaults.GetCustomControlIsDroppedDown(Me.ActiveControl) = False Then
+        If CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) = False Then
             If Me.Enabled = True Then
                 Select Case e.KeyCode
                     Case Keys.F5    'OK
@@ -264,13 +264,13 @@ Public Class ProductionLabelDetailForm
                 txtYoteiYmdFr.Text = .YoteiYmdFr
                 txtYoteiYmdTo.Text = .YoteiYmdTo
                 '開始日
-                txtStartYmdFr.Text = .YoteiYmdFr
-                txtStartYmdTo.Text = .YoteiYmdTo
+                txtStartYmdFr.Text = .StartYmdFr
+                txtStartYmdTo.Text = .StartYmdTo
                 '完成日
                 txtFinishYmdFr.Text = .FinishYmdFr
                 txtFinishYmdTo.Text = .FinishYmdTo
                 '事業所コンボ
-                ComboSetupModule.FK04_GetComboSelectIndex(cboJigyou, .JigyouCd, True, -1, 0)
+                FK04.FK04_GetComboSelectIndex(cboJigyou, .JigyouCd, True, -1, 0)
                 '部課
                 txtBukaCd.Text = .BukaCd
                 txtBukaCd.CdCheck()
@@ -359,8 +359,8 @@ Public Class ProductionLabelDetailForm
                 .YoteiYmdFr = txtYoteiYmdFr.Text
                 .YoteiYmdTo = txtYoteiYmdTo.Text
                 '開始日
-                .YoteiYmdFr = txtStartYmdFr.Text
-                .YoteiYmdTo = txtStartYmdTo.Text
+                .StartYmdFr = txtStartYmdFr.Text
+                .StartYmdTo = txtStartYmdTo.Text
                 '完成日
                 .FinishYmdFr = txtFinishYmdFr.Text
                 .FinishYmdTo = txtFinishYmdTo.Text

@@ -23,7 +23,7 @@ Partial Public Class CutDetailPrintForm
         Try
 
             'Shiftキーを押しながらTabキーでコントロールをﾌｫｰｶｽする
-            ControlDefs.SetShortcuts(Me, Me.GcShortcut1, {"cboJoken", "GrandTotalCheckBox", "spdOutputItem", "txtKikaku", "txtBikou", "txtHinBnrCd6", "txtDataStartLine", "cboPrinter"}, True)
+            CtlDef.SetShortcuts(Me, Me.GcShortcut1, {"cboJoken", "GrandTotalCheckBox", "spdOutputItem", "txtKikaku", "txtBikou", "txtHinBnrCd6", "txtDataStartLine", "cboPrinter"}, True)
 
             'ドラッグアンドドロップ可設定
             Me.InitChildCtrlAllowDrop(Me.pnlTab1)
@@ -35,13 +35,13 @@ Partial Public Class CutDetailPrintForm
             SpdComm.SetFocusIndicator(Me.spdOutputItem)
 
             '企画タイトル初期値
-            Me.lblHinNm2Title.Text = AppGlobals.gstrKIKAKU_TITLE
+            Me.lblHinNm2Title.Text = FK01.gstrKIKAKU_TITLE
 
             '事業所
-            Call ComboHelper.FK04_SetCombo_Jigyou(True, wkerrmsg, Me.BusinessCombo)
+            Call FK04.FK04_SetCombo_Jigyou(True, wkerrmsg, Me.BusinessCombo)
 
             '伝区ROM
-            Call ComboHelper.FK04_SetCombo_Denku_2(True, "D", "ON", wkerrmsg, Me.cboDenkuRm)
+            Call FK04.FK04_SetCombo_Denku_2(True, "D", "ON", wkerrmsg, Me.cboDenkuRm)
 
             ' Errors from filling the business and Denku combos are dropped here, so a failure in
             ' those loads does not abort the dialog. Only later errors reach the Finally block.
@@ -53,19 +53,19 @@ Partial Public Class CutDetailPrintForm
             Me.txtBikou.MaxLength = 40
 
             '品区分
-            Me.ProductKindName1Label.Text = AppGlobals.gstrHIN_KBN1
-            Me.ProductKindName2Label.Text = AppGlobals.gstrHIN_KBN2
-            Me.ProductKindName3Label.Text = AppGlobals.gstrHIN_KBN3
-            Me.ProductKindName4Label.Text = AppGlobals.gstrHIN_KBN4
-            Me.ProductKindName5Label.Text = AppGlobals.gstrHIN_KBN5
+            Me.ProductKindName1Label.Text = FK01.gstrHIN_KBN1
+            Me.ProductKindName2Label.Text = FK01.gstrHIN_KBN2
+            Me.ProductKindName3Label.Text = FK01.gstrHIN_KBN3
+            Me.ProductKindName4Label.Text = FK01.gstrHIN_KBN4
+            Me.ProductKindName5Label.Text = FK01.gstrHIN_KBN5
 
             '品項分類
-            Me.ProductNoticeLabel1.Text = AppGlobals.gstrHIN_BNR1
-            Me.ProductNoticeLabel2.Text = AppGlobals.gstrHIN_BNR2
-            Me.ProductNoticeLabel3.Text = AppGlobals.gstrHIN_BNR3
-            Me.ProductNoticeLabel4.Text = AppGlobals.gstrHIN_BNR4
-            Me.ProductNoticeLabel5.Text = AppGlobals.gstrHIN_BNR5
-            Me.ProductNoticeLabel6.Text = AppGlobals.gstrHIN_BNR6
+            Me.ProductNoticeLabel1.Text = FK01.gstrHIN_BNR1
+            Me.ProductNoticeLabel2.Text = FK01.gstrHIN_BNR2
+            Me.ProductNoticeLabel3.Text = FK01.gstrHIN_BNR3
+            Me.ProductNoticeLabel4.Text = FK01.gstrHIN_BNR4
+            Me.ProductNoticeLabel5.Text = FK01.gstrHIN_BNR5
+            Me.ProductNoticeLabel6.Text = FK01.gstrHIN_BNR6
 
             '並び順
             Call CutDetailReport.SetSortCombo(Me.cboKey1, Me.cboKey2, Me.cboKey3)
@@ -75,19 +75,19 @@ Partial Public Class CutDetailPrintForm
                 ' come from the global setting.
                 .orgMaxValue = 9999999D
                 .orgMinValue = -9999999D
-                .SetDisplayFields(AppGlobals.gKetaJUR_SYOSU_DISP, ",")
+                .SetDisplayFields(FK01.gKetaJUR_SYOSU_DISP, ",")
                 ' Clearing the field leaves it null instead of zero.
                 .AllowDeleteToNull = True
                 '入力ケタを設定
-                .SetInputFields(7, AppGlobals.gKetaJUR_SYOSU_DISP, "")
+                .SetInputFields(7, FK01.gKetaJUR_SYOSU_DISP, "")
             End With
             With Me.txtJurTo
                 .orgMaxValue = 9999999D
                 .orgMinValue = -9999999D
-                .SetDisplayFields(AppGlobals.gKetaJUR_SYOSU_DISP, ",")
+                .SetDisplayFields(FK01.gKetaJUR_SYOSU_DISP, ",")
                 .AllowDeleteToNull = True
                 '入力ケタを設定
-                .SetInputFields(7, AppGlobals.gKetaJUR_SYOSU_DISP, "")
+                .SetInputFields(7, FK01.gKetaJUR_SYOSU_DISP, "")
             End With
 
             ' Quantity uses the same 7-digit range, but its decimal places come from a separate
@@ -95,36 +95,36 @@ Partial Public Class CutDetailPrintForm
             With Me.txtInsuFr
                 .orgMaxValue = 9999999D
                 .orgMinValue = -9999999D
-                .SetDisplayFields(AppGlobals.gKetaSUR_SYOSU_DISP, ",")
+                .SetDisplayFields(FK01.gKetaSUR_SYOSU_DISP, ",")
                 .AllowDeleteToNull = True
                 '入力ケタを設定
-                .SetInputFields(7, AppGlobals.gKetaSUR_SYOSU_DISP, "")
+                .SetInputFields(7, FK01.gKetaSUR_SYOSU_DISP, "")
             End With
             With Me.txtInsuTo
                 .orgMaxValue = 9999999D
                 .orgMinValue = -9999999D
-                .SetDisplayFields(AppGlobals.gKetaSUR_SYOSU_DISP, ",")
+                .SetDisplayFields(FK01.gKetaSUR_SYOSU_DISP, ",")
                 .AllowDeleteToNull = True
                 '入力ケタを設定
-                .SetInputFields(7, AppGlobals.gKetaSUR_SYOSU_DISP, "")
+                .SetInputFields(7, FK01.gKetaSUR_SYOSU_DISP, "")
             End With
 
             ' Unit price allows 9 integer digits, plus or minus 999999999.
             With Me.txtTankaFr
                 .orgMaxValue = 999999999D
                 .orgMinValue = -999999999D
-                .SetDisplayFields(AppGlobals.gKetaTANKA_SYOSU_DISP, ",")
+                .SetDisplayFields(FK01.gKetaTANKA_SYOSU_DISP, ",")
                 .AllowDeleteToNull = True
                 '入力ケタを設定
-                .SetInputFields(9, AppGlobals.gKetaTANKA_SYOSU_DISP, "")
+                .SetInputFields(9, FK01.gKetaTANKA_SYOSU_DISP, "")
             End With
             With Me.txtTankaTo
                 .orgMaxValue = 999999999D
                 .orgMinValue = -999999999D
-                .SetDisplayFields(AppGlobals.gKetaTANKA_SYOSU_DISP, ",")
+                .SetDisplayFields(FK01.gKetaTANKA_SYOSU_DISP, ",")
                 .AllowDeleteToNull = True
                 '入力ケタを設定
-                .SetInputFields(9, AppGlobals.gKetaTANKA_SYOSU_DISP, "")
+                .SetInputFields(9, FK01.gKetaTANKA_SYOSU_DISP, "")
             End With
 
             ' Amount has no decimals. It goes up to 9999999999 (10 digits) on the positive side
@@ -153,7 +153,7 @@ Partial Public Class CutDetailPrintForm
             Dim wPrinterLst() As String
 
             '全画面印刷プリンタ(ＩＮＩより取得)
-            w_Ret = IniFileHelper.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", wPrinterName)
+            w_Ret = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", wPrinterName)
             ' The section name turns 002 into 001 in the form name. The save in btnOk_Click builds
             ' it the same way, so the two must stay in step or the stored printer is never found
             ' again.
@@ -162,10 +162,10 @@ Partial Public Class CutDetailPrintForm
             End If
 
             'プリンタ名(ワンタッチかも)
-            wWanPrn_Ret = ReportErrorHelper.Com02_CheckWanPrinter(wWanPrn, "", False)
+            wWanPrn_Ret = Com02.Com02_CheckWanPrinter(wWanPrn, "", False)
 
             'インストール済みのプリンタを取得する
-            wPrinterLst = ComboHelper.FK04_GetPrinter(wkprinterEx)
+            wPrinterLst = FK04.FK04_GetPrinter(wkprinterEx)
 
             Dim i As Integer
             ' Each printer name is used as both the display text and the value.
@@ -176,10 +176,10 @@ Partial Public Class CutDetailPrintForm
             ' Otherwise the name in wkprinterEx from FK04_GetPrinter is tried.
             If wWanPrn_Ret <> "" Then
                 '全画面印刷プリンタがＩＮＩに存在している
-                ComboHelper.FK04_GetComboSelectIndex(Me.cboPrinter, wWanPrn_Ret, True, 0, 1)
+                FK04.FK04_GetComboSelectIndex(Me.cboPrinter, wWanPrn_Ret, True, 0, 1)
             Else
                 '全画面印刷プリンタをデフォルトプリンタに
-                ComboHelper.FK04_GetComboSelectIndex(Me.cboPrinter, wkprinterEx, True, 0, 1)
+                FK04.FK04_GetComboSelectIndex(Me.cboPrinter, wkprinterEx, True, 0, 1)
                 '（表示はデフォルトプリンタになる）
                 If Me.cboPrinter.SelectedIndex = -1 And Me.cboPrinter.Items.Count > 0 Then
                     ' Falls back to the first installed printer. With no printers installed the
@@ -242,7 +242,7 @@ Partial Public Class CutDetailPrintForm
     ''' <remarks></remarks>
     Private Sub CutDetailPrintForm_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         ' While a dropdown is open, Esc, Enter and Tab are left to the dropdown.
-        If ControlDefs.GetCustomControlIsDroppedDown(Me.ActiveControl) = True Then
+        If CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) = True Then
             '編集中は ESC ENTER TAB 無効
             Exit Sub
         End If
@@ -330,7 +330,7 @@ Partial Public Class CutDetailPrintForm
             End If
 
             '全画面印刷プリンタを記録する
-            Call IniFileHelper.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", Me.cboPrinter.SelectedItem.Text)
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", Me.cboPrinter.SelectedItem.Text)
 
             ' DialogResult is set before Close so the caller sees OK. The printer name is written
             ' only after ErrCheck and SetSyosaiJoken both succeed.

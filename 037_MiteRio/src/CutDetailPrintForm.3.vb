@@ -11,9 +11,9 @@ Partial Public Class CutDetailPrintForm
 
         Try
             With m_curJoken
-                ComboHelper.FK04_GetComboSelectIndex(cboKey1, .Key(1), True, 0, 0)
-                ComboHelper.FK04_GetComboSelectIndex(cboKey2, .Key(2), True, 0, 0)
-                ComboHelper.FK04_GetComboSelectIndex(cboKey3, .Key(3), True, 0, 0)
+                FK04.FK04_GetComboSelectIndex(cboKey1, .Key(1), True, 0, 0)
+                FK04.FK04_GetComboSelectIndex(cboKey2, .Key(2), True, 0, 0)
+                FK04.FK04_GetComboSelectIndex(cboKey3, .Key(3), True, 0, 0)
 
                 SubtotalCheckBox1.Checked = .GokeiOn(1)
                 SubtotalCheckBox2.Checked = .GokeiOn(2)
@@ -58,7 +58,7 @@ Partial Public Class CutDetailPrintForm
                 '出荷倉庫コード
                 txtSyuSoukoCd.Text = .SoukoCd : txtSyuSoukoCd.CdCheck()
                 '事業
-                ComboHelper.FK04_GetComboSelectIndex(BusinessCombo, .JigyouCd, True, 0, 0)
+                FK04.FK04_GetComboSelectIndex(BusinessCombo, .JigyouCd, True, 0, 0)
                 '部課コード
                 txtBukaCd.Text = .BukaCd : txtBukaCd.CdCheck()
                 '担当者コード
@@ -69,7 +69,7 @@ Partial Public Class CutDetailPrintForm
                 '入力担当者
                 txtInpman.Text = .InpmanCd : txtInpman.CdCheck()
                 '伝区
-                ComboHelper.FK04_GetComboSelectIndex(cboDenkuRm, .DenkuCd, True, 0, 0)
+                FK04.FK04_GetComboSelectIndex(cboDenkuRm, .DenkuCd, True, 0, 0)
                 '商品
                 txtHinCdFr.Text = .HinCdFr : txtHinCdFr.CdCheck()
                 txtHinCdTo.Text = .HinCdTo : txtHinCdTo.CdCheck()
@@ -572,7 +572,7 @@ Partial Public Class CutDetailPrintForm
 
         Try
 
-            If AppGlobals.gcnnMain.BeginTrans() <> 0 Then
+            If FK01.gcnnMain.BeginTrans() <> 0 Then
                 strErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Function
             End If
@@ -582,7 +582,7 @@ Partial Public Class CutDetailPrintForm
 
             If CutDetailReport.SaveUserJoken(PI_JokenNm, PI_Joken, strErrMsg) < 0 Then Exit Function
 
-            AppGlobals.gcnnMain.Commit()
+            FK01.gcnnMain.Commit()
             ' Clearing the flag after commit keeps Finally from rolling back committed work.
             blnTrans = False
 
@@ -602,7 +602,7 @@ Partial Public Class CutDetailPrintForm
             ' Any non-zero result with an open transaction is rolled back, whether from a failed
             ' save or an exception.
             If UpdateJokenDB <> 0 And blnTrans = True Then
-                AppGlobals.gcnnMain.RollBack()
+                FK01.gcnnMain.RollBack()
                 blnTrans = False
             End If
 

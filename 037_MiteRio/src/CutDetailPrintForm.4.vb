@@ -111,7 +111,7 @@ Partial Public Class CutDetailPrintForm
         Me.OrderNoToBox.Text = Trim(Me.OrderNoToBox.Text)
     End Sub
 
-    Private Sub txtHinCdFr_Validated(sender As Object, e As EventArgs)
+    Private Sub txtHinCdFr_Validated(sender As Object, e As EventArgs) Handles txtHinCdFr.Validated
 
         '品コードTO < 品コードFR の場合、品コードTOにFRと同じ値をセット
         If Trim(txtHinCdTo.Text) < Trim(txtHinCdFr.Text) Then
@@ -408,7 +408,7 @@ Partial Public Class CutDetailPrintForm
         Try
             'ユーザー定義設定
             '幅を削除
-            Call IniFileHelper.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, "切断明細表" + "_" + MDL_LZ63_Main.m_curJoken.JokenNm + "_" + "幅", Nothing, "")
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, "切断明細表" + "_" + MDL_LZ63_Main.m_curJoken.JokenNm + "_" + "幅", Nothing, "")
         Catch ex As Exception
 
             Dim st As New System.Diagnostics.StackTrace()
@@ -440,7 +440,7 @@ Partial Public Class CutDetailPrintForm
             ' m_ExcelTemplateNm, not from this text box. Process.Start opens it with the program
             ' associated with the file type.
             If Trim(txtDesignSheetNm.Text) <> "" Then
-                System.Diagnostics.Process.Start(AppGlobals.gstrXlsDirNm & "\" & MDL_LZ63_Main.m_ExcelTemplateNm)
+                System.Diagnostics.Process.Start(FK01.gstrXlsDirNm & "\" & MDL_LZ63_Main.m_ExcelTemplateNm)
             End If
 
         Catch exas As System.Exception
@@ -467,13 +467,13 @@ Partial Public Class CutDetailPrintForm
 
         Const THIS_METHOD_NAME As String = NameOf(cboJoken_DropDownOpening)
         Dim strERRMSG As String = ""
-        Dim frmJoken As JokenSelectionForm = Nothing
+        Dim frmJoken As FRM_FK12_002 = Nothing
 
         Try
             ' Suppress the combo's own list, because the selection dialog replaces it.
             e.Cancel = True
 
-            frmJoken = New JokenSelectionForm(cboJoken.Text, MDL_LZ63_Main.m_defaultJoken)
+            frmJoken = New FRM_FK12_002(cboJoken.Text, MDL_LZ63_Main.m_defaultJoken)
             If frmJoken.ShowDialog(Me) = DialogResult.OK Then
                 JokenSelectChanged(frmJoken.m_SelectedNm)
             End If

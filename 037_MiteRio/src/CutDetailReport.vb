@@ -459,7 +459,7 @@ Module CutDetailReport
             ' Every condition from MakeJokenSQL ends in " AND ", so the company filter must come
             ' right after it to close the chain. When no filter is set, it is the only condition.
             _Sql.AppendLine("WHERE " & MakeJokenSQL(PI_Joken))
-            _Sql.AppendLine(" CUT.KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' ")
+            _Sql.AppendLine(" CUT.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             '********** ↑SQL文・共通部分を作成 **********
             _Sql.Append("ORDER BY ")
             ' Key index 0 is unused; the sort keys live at 1 to 3. Key(1) must be set, because the
@@ -528,7 +528,7 @@ Module CutDetailReport
 
             ' A negative result from ExecuteAdapter counts as failure, and the return stays at its
             ' initial -255.
-            If AppGlobals.gcnnMain.ExecuteAdapter(_Sql.ToString, PO_ds, "") < 0 Then
+            If FK01.gcnnMain.ExecuteAdapter(_Sql.ToString, PO_ds, "") < 0 Then
                 PO_ErrMsg = "切断データの読み込みに失敗しました"
                 Exit Try
             End If
@@ -579,10 +579,10 @@ Module CutDetailReport
         If PI_Joken.ChgYmdFr <> "" Then
             ' The From day is widened to 00:00:00 and the To day to 23:59:59. An update at any
             ' time on the To day therefore still matches.
-            _sbSQL.AppendLine("CUT.CHG_YMD >= '" & SqlStrLiteral(DateHelper.Com06_DayFmt(PI_Joken.ChgYmdFr)) & " 00:00:00' AND ")
+            _sbSQL.AppendLine("CUT.CHG_YMD >= '" & SqlStrLiteral(Com06.Com06_DayFmt(PI_Joken.ChgYmdFr)) & " 00:00:00' AND ")
         End If
         If PI_Joken.ChgYmdTo <> "" Then
-            _sbSQL.AppendLine("CUT.CHG_YMD <= '" & SqlStrLiteral(DateHelper.Com06_DayFmt(PI_Joken.ChgYmdTo)) & " 23:59:59' AND ")
+            _sbSQL.AppendLine("CUT.CHG_YMD <= '" & SqlStrLiteral(Com06.Com06_DayFmt(PI_Joken.ChgYmdTo)) & " 23:59:59' AND ")
         End If
 
         '伝票No
@@ -824,10 +824,10 @@ Module CutDetailReport
         ' N202204 'DRY NO DATA 対応 20220705 END
 
         _sbSQL.AppendLine("LEFT JOIN D07_JYU_BD AS JB ON JB.JDATA_NO = CUT.JDATA_NO AND JB.JMEI_SEQ = CUT.JMEI_SEQ " &
-                          "AND JB.KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' ")
+                          "AND JB.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
         ' JH hangs off JB, so a cut row with no order line also gets no order header, and
         ' JYU_TOKSK_NM1 falls back to ''.
-        _sbSQL.AppendLine("LEFT JOIN D06_JYU_HD AS JH ON JH.JDATA_NO = JB.JDATA_NO AND JH.KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' ")
+        _sbSQL.AppendLine("LEFT JOIN D06_JYU_HD AS JH ON JH.JDATA_NO = JB.JDATA_NO AND JH.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
         ' JSO is joined only in this list; GetExportData does not join it.
         _sbSQL.AppendLine(" LEFT JOIN M50_SOUKO AS JSO ON  JSO.SOUKO_CD = JB.SOUKO_CD AND JSO.KAISYA_CD = JB.KAISYA_CD ")
 
@@ -873,7 +873,7 @@ Module CutDetailReport
                         If _dr("KEY" & intNo & "_CD").ToString.Trim = "" Then
                             _dr("KEY" & intNo & "_CD") = " "
                         Else
-                            _dr("KEY" & intNo & "_CD") = DateHelper.Com06_DayFmt(DateHelper.Com06_99toDD(_dr("KEY" & intNo & "_CD").ToString))
+                            _dr("KEY" & intNo & "_CD") = Com06.Com06_DayFmt(Com06.Com06_99toDD(_dr("KEY" & intNo & "_CD").ToString))
                         End If
                     End If
                 Next
@@ -955,7 +955,7 @@ Module CutDetailReport
             End If
             ' The grand total uses flag 0, while every subtotal row uses 1. Its label sits in the
             ' KEY1_CD column.
-            PO_dt.Rows.Add({0, "＊" & AppGlobals.gstrKaiRyk & "計＊", "", "", "", "",
+            PO_dt.Rows.Add({0, "＊" & FK01.gstrKaiRyk & "計＊", "", "", "", "",
                           "", gokei_mae.Insu, gokei_mae.Jur, gokei_mae.Kin})
 
             _RetFunc = 0
@@ -1033,12 +1033,12 @@ Module CutDetailReport
                             "WHERE ")
             _sq.AppendLine(" TAN_CD = '' AND ")
             _sq.AppendLine(" PG_ID = 'LZ63' AND ")
-            _sq.AppendLine(" KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' ")
+            _sq.AppendLine(" KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             _ds = New DataSet
             ' UPDLOCK on all LZ63 rows of the company lasts until the surrounding transaction
             ' ends. This method starts none, so the lock only serializes concurrent saves when the
             ' caller runs it inside one. The rows read are discarded.
-            _msg = AppGlobals.gcnnMain.ExecuteAdapter(_sq.ToString, _ds, "")
+            _msg = FK01.gcnnMain.ExecuteAdapter(_sq.ToString, _ds, "")
             If _msg < 0 Then
                 PO_ErrMsg = "運用設定マスタのロックに失敗しました。"
                 Exit Try
@@ -1285,15 +1285,15 @@ Module CutDetailReport
                 _sq.AppendLine(" UNYO_VAL = N'" & SqlStrLiteral(_val(intRow)) & "', ")
                 ' Server time is fetched for each statement, so MNT_YMD can differ between keys
                 ' written in one save.
-                _sq.AppendLine(" MNT_YMD = '" & AppGlobals.gcnnMain.GetSvrTime(False) & "', ")
-                _sq.AppendLine(" INPMAN = '" & AppGlobals.gstrInpMan & "', ")
+                _sq.AppendLine(" MNT_YMD = '" & FK01.gcnnMain.GetSvrTime(False) & "', ")
+                _sq.AppendLine(" INPMAN = '" & FK01.gstrInpMan & "', ")
                 _sq.AppendLine(" CNTER = CNTER+1 ")
                 _sq.AppendLine("WHERE ")
                 _sq.AppendLine(" UNYO_KEY = '" & SqlStrLiteral(_key(intRow)) & "' AND ")
                 _sq.AppendLine(" TAN_CD = '' AND ")
                 _sq.AppendLine(" PG_ID = 'LZ63' AND ")
-                _sq.AppendLine(" KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' ")
-                _msg = AppGlobals.gcnnMain.RunSql(_sq.ToString, _intRow)
+                _sq.AppendLine(" KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
+                _msg = FK01.gcnnMain.RunSql(_sq.ToString, _intRow)
                 ' When the UPDATE succeeds without touching exactly one row, the key is inserted
                 ' instead. The INSERT sets no TAN_CD, so later UPDATEs find the row only if that
                 ' column defaults to ''.
@@ -1309,16 +1309,16 @@ Module CutDetailReport
                     _sq.AppendLine(" MNT_YMD , ")
                     _sq.AppendLine(" INPMAN ")
                     _sq.AppendLine(") VALUES ( ")
-                    _sq.AppendLine("'" & AppGlobals.gstrKaiCd & "', 'LZ63', ")
+                    _sq.AppendLine("'" & FK01.gstrKaiCd & "', 'LZ63', ")
                     _sq.AppendLine("'" & SqlStrLiteral(_key(intRow)) & "', ")
                     _sq.AppendLine("'" & SqlStrLiteral(_lbl(intRow)) & "', ")
                     _sq.AppendLine("N'" & SqlStrLiteral(_val(intRow)) & "', ")
-                    _sq.AppendLine("'" & AppGlobals.gcnnMain.GetSvrTime(False) & "', ")
-                    _sq.AppendLine("'" & AppGlobals.gcnnMain.GetSvrTime(False) & "', ")
-                    _sq.AppendLine("'" & AppGlobals.gstrInpMan & "' ")
+                    _sq.AppendLine("'" & FK01.gcnnMain.GetSvrTime(False) & "', ")
+                    _sq.AppendLine("'" & FK01.gcnnMain.GetSvrTime(False) & "', ")
+                    _sq.AppendLine("'" & FK01.gstrInpMan & "' ")
                     _sq.AppendLine(")")
 
-                    _msg = AppGlobals.gcnnMain.RunSql(_sq.ToString, 0)
+                    _msg = FK01.gcnnMain.RunSql(_sq.ToString, 0)
                     If Not _msg = 0 Then
                         PO_ErrMsg = "運用設定マスタの追加に失敗しました。"
                         Exit Try
@@ -1747,7 +1747,7 @@ Module CutDetailReport
                 _cellDef.cellWidth = 150
             Case "受注品名２"
                 'ユーザー情報設定項目名に変更
-                _cellDef.JpnNm = AppGlobals.gstrKIKAKU_TITLE
+                _cellDef.JpnNm = FK01.gstrKIKAKU_TITLE
                 _cellDef.fieldNm = "JYU_KIKAKU"
                 _cellDef.cellWidth = 84
             Case "受注寸法１"
@@ -1797,7 +1797,7 @@ Module CutDetailReport
                 _cellDef.cellWidth = 150
             Case "型番・規格"
                 'ユーザー情報設定項目名に変更
-                _cellDef.JpnNm = AppGlobals.gstrKIKAKU_TITLE
+                _cellDef.JpnNm = FK01.gstrKIKAKU_TITLE
                 _cellDef.fieldNm = "HIN_NM2"
                 _cellDef.cellWidth = 84
             Case "行No"
@@ -1861,34 +1861,34 @@ Module CutDetailReport
                 _cellDef.cellWidth = 84
             Case "商品分類１名"
                 'ユーザー情報設定項目名に変更
-                _cellDef.JpnNm = AppGlobals.gstrHIN_BNR1
+                _cellDef.JpnNm = FK01.gstrHIN_BNR1
                 _cellDef.fieldNm = "HIN_BNR_NM1"
                 _cellDef.cellWidth = 100
             Case "商品分類２名"
                 'ユーザー情報設定項目名に変更
-                _cellDef.JpnNm = AppGlobals.gstrHIN_BNR2
+                _cellDef.JpnNm = FK01.gstrHIN_BNR2
                 _cellDef.fieldNm = "HIN_BNR_NM2"
                 _cellDef.cellWidth = 100
             Case "商品分類３名"
                 'ユーザー情報設定項目名に変更
-                _cellDef.JpnNm = AppGlobals.gstrHIN_BNR3
+                _cellDef.JpnNm = FK01.gstrHIN_BNR3
                 _cellDef.fieldNm = "HIN_BNR_NM3"
                 _cellDef.cellWidth = 100
 
             ' N202204 Dry 対応項目追加 'DRY NO DATA 対応 20220705 START
             Case "商品分類４名"
                 'ユーザー情報設定項目名に変更
-                _cellDef.JpnNm = AppGlobals.gstrHIN_BNR4
+                _cellDef.JpnNm = FK01.gstrHIN_BNR4
                 _cellDef.fieldNm = "HIN_BNR_NM4"
                 _cellDef.cellWidth = 100
             Case "商品分類５名"
                 'ユーザー情報設定項目名に変更
-                _cellDef.JpnNm = AppGlobals.gstrHIN_BNR5
+                _cellDef.JpnNm = FK01.gstrHIN_BNR5
                 _cellDef.fieldNm = "HIN_BNR_NM5"
                 _cellDef.cellWidth = 100
             Case "商品分類６名"
                 'ユーザー情報設定項目名に変更
-                _cellDef.JpnNm = AppGlobals.gstrHIN_BNR6
+                _cellDef.JpnNm = FK01.gstrHIN_BNR6
                 _cellDef.fieldNm = "HIN_BNR_NM6"
                 _cellDef.cellWidth = 100
                 'DRY NO DATA 対応 20220705 END
@@ -1948,8 +1948,8 @@ Module CutDetailReport
 
                     ' With the login-office setting, the office filter starts at the user's own
                     ' office.
-                    If AppGlobals.gunyKNSK_INIT_JIGYOU = Definitions.genmKnskInitJigyou.LoginJigyou Then
-                        PO_Joken.JigyouCd = AppGlobals.gstrInpJigyou
+                    If FK01.gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
+                        PO_Joken.JigyouCd = FK01.gstrInpJigyou
                     End If
 
                     ' Calls come in line-1/line-2 pairs, so both lists stay the same length and
@@ -2015,8 +2015,8 @@ Module CutDetailReport
                     PO_Joken.Key(3) = "伝票No"
                     PO_Joken.LineCount = 1
 
-                    If AppGlobals.gunyKNSK_INIT_JIGYOU = Definitions.genmKnskInitJigyou.LoginJigyou Then
-                        PO_Joken.JigyouCd = AppGlobals.gstrInpJigyou
+                    If FK01.gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
+                        PO_Joken.JigyouCd = FK01.gstrInpJigyou
                     End If
 
                     PO_Joken.AddHyoji(1, MakeCellDef("商品ｺｰﾄﾞ"))
@@ -2096,9 +2096,9 @@ Module CutDetailReport
                     .AddList("伝区", "伝区")
                     .AddList("商品カナ名", "商品カナ名")
                     ' N202204 'DRY NO DATA 対応 20220706 START
-                    .AddList(AppGlobals.gstrHIN_BNR1, AppGlobals.gstrHIN_BNR1)
-                    .AddList(AppGlobals.gstrHIN_BNR2, AppGlobals.gstrHIN_BNR2)
-                    .AddList(AppGlobals.gstrHIN_BNR3, AppGlobals.gstrHIN_BNR3)
+                    .AddList(FK01.gstrHIN_BNR1, FK01.gstrHIN_BNR1)
+                    .AddList(FK01.gstrHIN_BNR2, FK01.gstrHIN_BNR2)
+                    .AddList(FK01.gstrHIN_BNR3, FK01.gstrHIN_BNR3)
                     ' DRY NO DATA 対応 20220706 END
                 End With
             Next
@@ -2153,11 +2153,11 @@ Module CutDetailReport
             _strTitleSelCol = ""
             ' Joins the selected column expressions with ", ". At least one column must be
             ' selected, because the fixed columns above end with a comma.
-            For i As Integer = 0 To UBound(ExportDefinitions.gusrFK12_ColSelect)
+            For i As Integer = 0 To UBound(FK12.gusrFK12_ColSelect)
                 If _strTitleSelCol <> "" Then
                     _strTitleSelCol = _strTitleSelCol & ", "
                 End If
-                _strTitleSelCol = _strTitleSelCol & ExportDefinitions.gusrFK12_ColSelect(i).SqlColNm
+                _strTitleSelCol = _strTitleSelCol & FK12.gusrFK12_ColSelect(i).SqlColNm
             Next
 
             '********** ↓SQL文・共通部分を作成 **********
@@ -2188,27 +2188,27 @@ Module CutDetailReport
             ' N202204 'DRY NO DATA 対応 20220705 END
 
             _Sql.AppendLine("LEFT JOIN D07_JYU_BD AS JB ON JB.JDATA_NO = CUT.JDATA_NO AND JB.JMEI_SEQ = CUT.JMEI_SEQ " &
-                      "AND JB.KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' ")
+                      "AND JB.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             ' This join list matches MakeJoinTblSQL except that JSO is not joined, so columns
             ' using that alias cannot be exported.
-            _Sql.AppendLine("LEFT JOIN D06_JYU_HD AS JH ON JH.JDATA_NO = JB.JDATA_NO AND JH.KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' ")
+            _Sql.AppendLine("LEFT JOIN D06_JYU_HD AS JH ON JH.JDATA_NO = JB.JDATA_NO AND JH.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
             ' The condition chain ends with AND and is closed by the company filter on the next
             ' line.
             _Sql.AppendLine("WHERE " & MakeJokenSQL(PI_Joken))
-            _Sql.AppendLine("CUT.KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' ")
+            _Sql.AppendLine("CUT.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             '********** ↑SQL文・共通部分を作成 **********
             _Sql.AppendLine("ORDER BY ")
             ' Each sort entry ends with ", ", and the fixed B_DATA_NO, B_LINE_NO terms close the
             ' list, so they must stay last.
             For i As Integer = 0 To 2
-                If Not ExportDefinitions.gintFK12_SortCol(i) = "" Then
-                    _Sql.AppendLine(ExportDefinitions.gintFK12_SortCol(i) & " " & ExportDefinitions.gstrFK12_SortType(i) & ", ")
+                If Not FK12.gintFK12_SortCol(i) = "" Then
+                    _Sql.AppendLine(FK12.gintFK12_SortCol(i) & " " & FK12.gstrFK12_SortType(i) & ", ")
                 End If
             Next
             _Sql.AppendLine(" B_DATA_NO ASC, B_LINE_NO ASC ")
 
-            If AppGlobals.gcnnMain.ExecuteAdapter(_Sql.ToString, PO_ds, "") < 0 Then
+            If FK01.gcnnMain.ExecuteAdapter(_Sql.ToString, PO_ds, "") < 0 Then
                 PO_ErrMsg = "切断データの読み込みに失敗しました"
                 Exit Try
             End If

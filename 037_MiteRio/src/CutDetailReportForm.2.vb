@@ -3,7 +3,7 @@ Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
 
 Partial Public Class CutDetailReportForm
-    Inherits BaseListForm
+    Inherits FRM_COM01_001
 
 #Region " 定数 "
 
@@ -37,7 +37,7 @@ Partial Public Class CutDetailReportForm
     ''' <summary>
     ''' Only the first key name is preset; the other three slots start empty.
     ''' </summary>
-    Dim m_keyNm() As String = {AppGlobals.gstrKaiRyk, "", "", ""}
+    Dim m_keyNm() As String = {FK01.gstrKaiRyk, "", "", ""}
 #End Region
 
 #Region " コントロール "
@@ -58,7 +58,7 @@ Partial Public Class CutDetailReportForm
             pnl1.Dock = DockStyle.Fill
 
             ' 画面最終終了位置をINIから取得
-            If IniFileHelper.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "WindowState", strVal) = 0 And strVal <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strVal) = 0 And strVal <> "" Then
                 ' WindowState is stored as the enum's number, so it is compared as text. When
                 ' maximized, the saved size and position are not applied. When minimized, none are
                 ' applied, so the form does not reopen at a minimized window's size and position.
@@ -67,31 +67,31 @@ Partial Public Class CutDetailReportForm
                 ElseIf strVal <> CStr(FormWindowState.Minimized) Then
                     ' A non-numeric value in any of these keys makes CInt throw; the Catch then
                     ' shows the error and sets Abort.
-                    If IniFileHelper.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strVal) = 0 And strVal <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strVal) = 0 And strVal <> "" Then
                         Me.Width = CInt(strVal)
                     End If
-                    If IniFileHelper.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strVal) = 0 And strVal <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strVal) = 0 And strVal <> "" Then
                         Me.Height = CInt(strVal)
                     End If
-                    If IniFileHelper.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenTop", strVal) = 0 And strVal <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strVal) = 0 And strVal <> "" Then
                         Me.Top = CInt(strVal)
                     End If
-                    If IniFileHelper.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strVal) = 0 And strVal <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strVal) = 0 And strVal <> "" Then
                         Me.Left = CInt(strVal)
                     End If
                 End If
             End If
 
             '履歴取得
-            If IniFileHelper.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "Preview", strVal) = 0 And strVal = "0" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", strVal) = 0 And strVal = "0" Then
                 chkPreview.Checked = False
             Else
                 chkPreview.Checked = True
             End If
 
-            ' Built as "SeldaFen_ListFmt" & program ID & "_" & program name & ".xlsx", so renaming
+            ' Built as "FkHb_ListFmt" & program ID & "_" & program name & ".xlsx", so renaming
             ' the program means renaming the template file too.
-            m_ExcelTemplateNm = "SeldaFen_ListFmt" & AppGlobals.gstrPgID & "_" & AppGlobals.gstrPgNm & ".xlsx"
+            m_ExcelTemplateNm = "FkHb_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
 
             pnl1.SendToBack()
             pnlFoot.SendToBack()
@@ -106,17 +106,17 @@ Partial Public Class CutDetailReportForm
             End If
 
             ' 権限取得
-            If AppGlobals.FK01_GetKengen(C_NSKINP_PGID, AppGlobals.gstrInpMan, _permissionKind, strErrMsg) <> 0 Then
+            If FK01.FK01_GetKengen(C_NSKINP_PGID, FK01.gstrInpMan, _permissionKind, strErrMsg) <> 0 Then
                 Exit Try
             End If
 
-            Call IniFileHelper.Com05_PathBuild(AppGlobals.gstrExeDirNm, C_NSKINP_EXENAME, m_exePath_NskInp)
+            Call Com05.Com05_PathBuild(FK01.gstrExeDirNm, C_NSKINP_EXENAME, m_exePath_NskInp)
 
             ' ソートコンボ設定
             Call CutDetailReport.SetSortCombo(cboKey1, cboKey2, cboKey3)
 
             ' 事業所コンボ設定
-            Call ComboHelper.FK04_SetCombo_Jigyou(True, strErrMsg, cboJigyou)
+            Call FK04.FK04_SetCombo_Jigyou(True, strErrMsg, cboJigyou)
 
             ' 既定の条件
             m_defaultJoken.Clear()
@@ -137,7 +137,7 @@ Partial Public Class CutDetailReportForm
             ' InvariantInfo keeps the Gregorian year and ASCII digits under any user culture. For
             ' a May run the value is "yyyy0501".
             txtDenYmdFr.Text = Now.ToString("yyyyMM", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "01"
-            txtDenYmdTo.Text = DateHelper.Com06_99toDD(Now.ToString("yyyyMM", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "99")
+            txtDenYmdTo.Text = Com06.Com06_99toDD(Now.ToString("yyyyMM", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "99")
             txtChgYmdFr.Text = ""
             txtChgYmdTo.Text = ""
 
@@ -164,11 +164,11 @@ Partial Public Class CutDetailReportForm
 
         Try
             '起動PGポート登録
-            If AppGlobals.FK01_UpdateActivePG(AppGlobals.gstrPgID, Me.Handle, strErrMsg) < 0 Then
+            If FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, strErrMsg) < 0 Then
                 Exit Try
             End If
 
-            Call ControlDefs.SetShortcuts(Me, GcShortcut1, Nothing, True)
+            Call CtlDef.SetShortcuts(Me, GcShortcut1, Nothing, True)
 
             ' メイン画面 初期化
             Call SubChangeMode(MyMode.Init)
@@ -197,28 +197,28 @@ Partial Public Class CutDetailReportForm
         Dim strErrMsg As String = ""
 
         ' Saves the selected condition set's name under "ZenkaiJokenNm" for this user.
-        Call AppGlobals.FK01_WriteUnyoInfo(
-                "LZ63", AppGlobals.gstrInpMan,
+        Call FK01.FK01_WriteUnyoInfo(
+                "LZ63", FK01.gstrInpMan,
                 "ZenkaiJokenNm", cboJoken.SelectedItem.Text,
                 strErrMsg, True, True, "", "", "", "")
 
         '操作ログ書き込み（終了ボタン押下）
-        Call AppGlobals.FK01_WriteOpeLog("終了", "")
+        Call FK01.FK01_WriteOpeLog("終了", "")
 
         ' 画面最終終了位置をINIに保存
-        Call IniFileHelper.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))
         ' Size and position are written in every window state; the constructor only applies them
         ' when the saved state is neither maximized nor minimized.
-        Call IniFileHelper.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
-        Call IniFileHelper.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
-        Call IniFileHelper.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
-        Call IniFileHelper.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
         '履歴保存
         If chkPreview.Checked Then
             ' Written as "1" or "0" to match the read in the constructor, where only "0" unchecks.
-            Call IniFileHelper.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "Preview", "1")
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", "1")
         Else
-            Call IniFileHelper.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "Preview", "0")
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", "0")
         End If
     End Sub
 #End Region
@@ -226,7 +226,7 @@ Partial Public Class CutDetailReportForm
 #Region "FRM_LZ63_001_KeyDown : キー操作"
     Private Sub FRM_LZ63_001_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         ' Leaves keys alone while a dropdown is open, so F1 goes to the list.
-        If ControlDefs.GetCustomControlIsDroppedDown(Me.ActiveControl) Then Exit Sub
+        If CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) Then Exit Sub
 
         ' The form is disabled while the condition dialog and search run, so F1 cannot start a
         ' second search.
@@ -316,7 +316,7 @@ Partial Public Class CutDetailReportForm
             '2016/04/20 「単価」 特別処理　START
             ' 通貨型(符号有り)
             nRet = SpdComm.AddNamedStyle_Currency(
-              spdMain, C_STYLENAME_TANKA, AppGlobals.gKetaTANKA_SYOSU_DISP,
+              spdMain, C_STYLENAME_TANKA, FK01.gKetaTANKA_SYOSU_DISP,
               -999999999, 999999999, True, strErrMsg,
               True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, LeadingZero.UseRegional)
             ' Unit price: 9 integer digits, with the decimal count taken from the global display
@@ -328,7 +328,7 @@ Partial Public Class CutDetailReportForm
 
             ' 通貨型(符号有り)
             nRet = SpdComm.AddNamedStyle_Currency(
-              spdMain, C_STYLENAME_SUR, AppGlobals.gKetaSUR_SYOSU_DISP,
+              spdMain, C_STYLENAME_SUR, FK01.gKetaSUR_SYOSU_DISP,
               -9999999, 9999999, True, strErrMsg,
               True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, LeadingZero.UseRegional)
             ' Quantity and its counterpart allow 7 integer digits; decimals come from their own
@@ -338,7 +338,7 @@ Partial Public Class CutDetailReportForm
             End If
 
             nRet = SpdComm.AddNamedStyle_Currency(
-              spdMain, C_STYLENAME_JUR, AppGlobals.gKetaJUR_SYOSU_DISP,
+              spdMain, C_STYLENAME_JUR, FK01.gKetaJUR_SYOSU_DISP,
               -9999999, 9999999, True, strErrMsg,
               True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, LeadingZero.UseRegional)
             If nRet <> 0 Then

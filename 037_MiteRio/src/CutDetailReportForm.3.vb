@@ -1,7 +1,7 @@
 Imports FarPoint.Win.Spread
 
 Partial Public Class CutDetailReportForm
-    Inherits BaseListForm
+    Inherits FRM_COM01_001
 
 #Region " 定数 "
 #End Region
@@ -30,7 +30,7 @@ Partial Public Class CutDetailReportForm
             If ret < 0 Then Exit Sub
 
             '「データ取得中」画面オープン
-            m_frmSyori = New ProgressForm(Me, True, {"データ取得中", "データ表示中"})
+            m_frmSyori = New FRM_COM09_001(Me, True, {"データ取得中", "データ表示中"})
             m_frmSyori.SetBarValue(1, 0, 0)
 
             FK01_WriteOpeLog("集計", cboJoken.Text & ", 伝票日付:  " & txtDenYmdFr.Text & " ～ " & txtDenYmdTo.Text)
@@ -80,11 +80,11 @@ Partial Public Class CutDetailReportForm
             m_cellList.Clear()
             ' Hyoji_1 comes first, then Hyoji_2. Each definition carries its own position, so one
             ' list covers both lines.
-            For k = 0 To m_curJoken.Hyoji_1.Count - 1
-                m_cellList.Add(m_curJoken.Hyoji_1(k))
+            For k = 0 To m_curJoken.DisplayLine1Items.Count - 1
+                m_cellList.Add(m_curJoken.DisplayLine1Items(k))
             Next
-            For k = 0 To m_curJoken.Hyoji_2.Count - 1
-                m_cellList.Add(m_curJoken.Hyoji_2(k))
+            For k = 0 To m_curJoken.DisplayLine2Items.Count - 1
+                m_cellList.Add(m_curJoken.DisplayLine2Items(k))
             Next
 
             'シートデータを抽出データで表示
@@ -328,24 +328,24 @@ PROC_END:
             '抽出項目
             _reportSheet.Columns.Remove(1, _reportSheet.Columns.Count - 2)
 
-            _reportSheet.Columns.Add(1, m_curJoken.Hyoji_1.Count - 1)
+            _reportSheet.Columns.Add(1, m_curJoken.DisplayLine1Items.Count - 1)
             _reportSheet.ColumnHeader.Rows.Count = m_curJoken.LineCount
 
             For i As Integer = 0 To m_curJoken.LineCount - 1
                 _reportSheet.ColumnHeader.Rows(i).Height = 21
             Next i
 
-            For k = 0 To m_curJoken.Hyoji_1.Count - 1
-                _reportSheet.Columns(k + 1).Width = m_curJoken.Hyoji_1(k).cellWidth
-                _reportSheet.ColumnHeader.Cells(0, k + 1).Text = m_curJoken.Hyoji_1(k).JpnNm
+            For k = 0 To m_curJoken.DisplayLine1Items.Count - 1
+                _reportSheet.Columns(k + 1).Width = m_curJoken.DisplayLine1Items(k).cellWidth
+                _reportSheet.ColumnHeader.Cells(0, k + 1).Text = m_curJoken.DisplayLine1Items(k).JpnNm
 
                 If m_curJoken.LineCount = 2 Then
                     ' With two lines per record, Hyoji_2 must have at least as many items as
                     ' Hyoji_1. Each column takes the wider of its two cells.
-                    If _reportSheet.Columns(k + 1).Width < m_curJoken.Hyoji_2(k).cellWidth Then
-                        _reportSheet.Columns(k + 1).Width = m_curJoken.Hyoji_2(k).cellWidth
+                    If _reportSheet.Columns(k + 1).Width < m_curJoken.DisplayLine2Items(k).cellWidth Then
+                        _reportSheet.Columns(k + 1).Width = m_curJoken.DisplayLine2Items(k).cellWidth
                     End If
-                    _reportSheet.ColumnHeader.Cells(1, k + 1).Text = m_curJoken.Hyoji_2(k).JpnNm
+                    _reportSheet.ColumnHeader.Cells(1, k + 1).Text = m_curJoken.DisplayLine2Items(k).JpnNm
 
                 End If
 

@@ -15,7 +15,7 @@ Imports System.Text
 
 
 Partial Public Class CutDetailReportForm
-    Inherits BaseListForm
+    Inherits FRM_COM01_001
 
     '----- ローカル定数宣言 -------------------------------------------------
 
@@ -116,14 +116,14 @@ Partial Public Class CutDetailReportForm
                 comboObj = cboKey1
                 ' Only the sort keys, the division and the person code are restored here. The date
                 ' fields keep whatever the controls already hold.
-                ComboHelper.FK04_GetComboSelectIndex(comboObj, .Key(1))
+                FK04.FK04_GetComboSelectIndex(comboObj, .Key(1), True, 0, 0)
                 comboObj = cboKey2
-                ComboHelper.FK04_GetComboSelectIndex(comboObj, .Key(2))
+                FK04.FK04_GetComboSelectIndex(comboObj, .Key(2), True, 0, 0)
                 comboObj = cboKey3
-                ComboHelper.FK04_GetComboSelectIndex(comboObj, .Key(3))
+                FK04.FK04_GetComboSelectIndex(comboObj, .Key(3), True, 0, 0)
 
                 comboObj = cboJigyou
-                ComboHelper.FK04_GetComboSelectIndex(comboObj, .JigyouCd)
+                FK04.FK04_GetComboSelectIndex(comboObj, .JigyouCd, True, 0, 0)
                 txtTanCd.Text = .TanCd
                 txtTanCd.CdCheck()
 
@@ -294,7 +294,7 @@ Partial Public Class CutDetailReportForm
             ' A result of 15 means the entry screen is already open on this terminal. Negative
             ' results end quietly unless WW_ErrMsg was filled; the Finally block shows any
             ' message.
-            WW_Ret = AppGlobals.FK01_FncCheckHyojiPG(C_NSKINP_PGID, WW_NskInpHwnd, WW_ErrMsg)
+            WW_Ret = FK01.FK01_FncCheckHyojiPG(C_NSKINP_PGID, WW_NskInpHwnd, WW_ErrMsg)
 
             If WW_Ret < 0 Then Exit Sub
 
@@ -308,7 +308,7 @@ Partial Public Class CutDetailReportForm
             Dim wkTanmatu As String = ""
             ' A positive result means another terminal holds this PGID, and wkTanmatu names it.
             ' The message is shown by the Finally block after Exit Sub.
-            WW_Ret = AppGlobals.FK01_FncEntry_PGID(C_NSKINP_PGID, wkPgName, wkTanmatu, WW_ErrMsg, False)
+            WW_Ret = FK01.FK01_FncEntry_PGID(C_NSKINP_PGID, wkPgName, wkTanmatu, WW_ErrMsg, False)
             If WW_Ret = 0 Then
 
             ElseIf WW_Ret > 0 Then
@@ -478,7 +478,7 @@ RETRY_READ_NSKINP_HWND:
             '////////////////////////////////////////////////////////////////////////////////
             '処理中フォーム表示
             '////////////////////////////////////////////////////////////////////////////////
-            m_frmSyori = New ProgressForm(Me, True, New String() {"データ取得中", "データ出力中"})
+            m_frmSyori = New FRM_COM09_001(Me, True, New String() {"データ取得中", "データ出力中"})
             m_frmSyori.SetBarValue(1, 0, 0)
 
             '----------------------------------------------------------
@@ -487,7 +487,7 @@ RETRY_READ_NSKINP_HWND:
             '現在のコントロールから検索条件を得る
             Call SetJokenFromCtrl()
 
-            Call AppGlobals.FK01_WriteOpeLog("出力", "伝票日付: " & txtDenYmdFr.Text & " ～ " & txtDenYmdTo.Text)
+            Call FK01.FK01_WriteOpeLog("出力", "伝票日付: " & txtDenYmdFr.Text & " ～ " & txtDenYmdTo.Text)
 
             'データ取得
             DS = New DataSet
@@ -547,7 +547,7 @@ RETRY_READ_NSKINP_HWND:
             Dim WW_ParamFileNmData As String = gstrMyTmpDirNm & C_EXP_DATA_FILE_NM
 
             Dim WW_Param() As String = New String() {WW_ParamFileNmFmt, WW_ParamFileNmData}
-            WW_Ret = Com08.COM08_RunMacro(gstrXlsDirNm, "\SeldaFen_ListFmtMeisai.xlsm", "gSubMeisai_Exoprt", ExportDefinitions.gstrFK12_ExportFileNm, THIS_FUNC_MSG_AREA, WW_Param)
+            WW_Ret = Com08.COM08_RunMacro(gstrXlsDirNm, "\FkHb_ListFmtMeisai.xlsm", "gSubMeisai_Exoprt", FK12.gstrFK12_ExportFileNm, THIS_FUNC_MSG_AREA, WW_Param)
             If WW_Ret < 0 Then
                 Exit Sub
             End If
@@ -570,7 +570,7 @@ RETRY_READ_NSKINP_HWND:
 
             Try
                 If Not (m_frmSyori Is Nothing) Then
-                    Call AppGlobals.FK01_FncToTopGamen(Me.Handle, "")
+                    Call FK01.FK01_FncToTopGamen(Me.Handle, "")
                     m_frmSyori.Close()
                     m_frmSyori = Nothing
                 End If
@@ -631,13 +631,13 @@ RETRY_READ_NSKINP_HWND:
             WW_ThisMsg = ""
             ' The last printer used is read from the ini file, in the section named after this
             ' form.
-            IniFileHelper.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", WW_ZenkaiPrinterNm)
+            Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", WW_ZenkaiPrinterNm)
 
             Dim WW_PrinterNm As String = ""
             ' When no printer name comes back, WW_ThisMsg is used as the name. Printing stops only
             ' when that is also empty and preview is off. With preview on, the run continues with
             ' an empty printer name.
-            WW_PrinterNm = ReportErrorHelper.Com02_CheckWanPrinter(WW_ZenkaiPrinterNm, WW_ThisMsg, False)
+            WW_PrinterNm = Com02.Com02_CheckWanPrinter(WW_ZenkaiPrinterNm, WW_ThisMsg, False)
             If WW_PrinterNm = "" Then
                 WW_PrinterNm = WW_ThisMsg
                 If chkPreview.Checked = False And WW_PrinterNm = "" Then
@@ -650,7 +650,7 @@ RETRY_READ_NSKINP_HWND:
             ' gstrDefaultPrinterNm on every path.
             FK01_SetDefaultPrinter(WW_PrinterNm)
 
-            Call AppGlobals.FK01_WriteOpeLog("印刷", Me.cboJoken.Text & ", 伝票日付: " & txtDenYmdFr.Text & " ～ " & txtDenYmdTo.Text)
+            Call FK01.FK01_WriteOpeLog("印刷", Me.cboJoken.Text & ", 伝票日付: " & txtDenYmdFr.Text & " ～ " & txtDenYmdTo.Text)
             ' This must run before XlsxReport1's document is handed to the preview below. A
             ' negative result stops printing.
             WW_Ret = PrintCommon(False, THIS_FUNC_MSG_AREA)
@@ -678,7 +678,7 @@ RETRY_READ_NSKINP_HWND:
 
             Try
                 If Not (m_frmSyori Is Nothing) Then
-                    Call AppGlobals.FK01_FncToTopGamen(Me.Handle, "")
+                    Call FK01.FK01_FncToTopGamen(Me.Handle, "")
                     m_frmSyori.Close()
                     m_frmSyori = Nothing
                 End If
@@ -716,13 +716,13 @@ RETRY_READ_NSKINP_HWND:
             Me.Enabled = False
             Me.Cursor = Cursors.WaitCursor
 
-            Call AppGlobals.FK01_WriteOpeLog("エクセル", Me.cboJoken.Text & ", 伝票日付: " & txtDenYmdFr.Text & " ～ " & txtDenYmdTo.Text)
+            Call FK01.FK01_WriteOpeLog("エクセル", Me.cboJoken.Text & ", 伝票日付: " & txtDenYmdFr.Text & " ～ " & txtDenYmdTo.Text)
 
 
             ' Setting Length to 0 clears the builder for reuse. The header uses m_curJoken, which
             ' holds the conditions last taken from the controls, not what is typed now.
             m_prtJoken.Length = 0
-            m_prtJoken.AppendLine("伝票日付: " & DateHelper.Com06_DayFmt(m_curJoken.DenYmdFr) & "～" & DateHelper.Com06_DayFmt(m_curJoken.DenYmdTo) & " ")
+            m_prtJoken.AppendLine("伝票日付: " & Com06.Com06_DayFmt(m_curJoken.DenYmdFr) & "～" & Com06.Com06_DayFmt(m_curJoken.DenYmdTo) & " ")
             Dim WW_Kensaku As String = ""
             ' Blank sort keys are skipped and the others are joined with "、". For example, keys
             ' "A", "B", "C" give the line "A、B、C順".
@@ -745,7 +745,7 @@ RETRY_READ_NSKINP_HWND:
 
             Try
                 If Not (m_frmSyori Is Nothing) Then
-                    Call AppGlobals.FK01_FncToTopGamen(Me.Handle, "")
+                    Call FK01.FK01_FncToTopGamen(Me.Handle, "")
                     m_frmSyori.Close()
                     m_frmSyori = Nothing
                 End If

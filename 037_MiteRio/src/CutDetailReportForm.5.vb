@@ -4,7 +4,7 @@ Imports AdvanceSoftware.VBReport
 Imports System.Globalization
 
 Partial Public Class CutDetailReportForm
-    Inherits MiteRio.BaseListForm
+    Inherits MiteRio.FRM_COM01_001
 
 #Region "プリント／印刷"
     Protected Function PrintCommon(PI_ForExcel As Boolean, ByRef PO_ErrMsg As String) As Integer
@@ -21,8 +21,8 @@ Partial Public Class CutDetailReportForm
             PO_ErrMsg = ""
 
             'テンプレートファイル
-            WW_PATH = AppGlobals.gstrXlsDirNm & "\" & m_ExcelTemplateNm
-            If IniFileHelper.Com05_CheckFileExist(WW_PATH, False) <> 0 Then
+            WW_PATH = FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm
+            If Com05.Com05_CheckFileExist(WW_PATH, False) <> 0 Then
                 PO_ErrMsg = "デザインファイルがありません" & vbCrLf _
                             & "(" & WW_PATH & ")"
                 Exit Function
@@ -34,10 +34,10 @@ Partial Public Class CutDetailReportForm
             m_prtJoken.Length = 0
             ' A range is shown when either bound is set.
             If m_curJoken.DenYmdFr <> "" Or m_curJoken.DenYmdTo <> "" Then
-                m_prtJoken.Append("切断日: " & DateHelper.Com06_DayFmt(m_curJoken.DenYmdFr) & "～" & DateHelper.Com06_DayFmt(m_curJoken.DenYmdTo) & " ")
+                m_prtJoken.Append("切断日: " & Com06.Com06_DayFmt(m_curJoken.DenYmdFr) & "～" & Com06.Com06_DayFmt(m_curJoken.DenYmdTo) & " ")
             End If
             If m_curJoken.ChgYmdFr <> "" Or m_curJoken.ChgYmdTo <> "" Then
-                m_prtJoken.Append("更新日: " & DateHelper.Com06_DayFmt(m_curJoken.ChgYmdFr) & "～" & DateHelper.Com06_DayFmt(m_curJoken.ChgYmdTo) & " ")
+                m_prtJoken.Append("更新日: " & Com06.Com06_DayFmt(m_curJoken.ChgYmdFr) & "～" & Com06.Com06_DayFmt(m_curJoken.ChgYmdTo) & " ")
             End If
             If Trim(m_curJoken.Key(1)) <> "" Then
                 m_prtJoken.Append(m_curJoken.Key(1) & "順 ")
@@ -52,7 +52,7 @@ Partial Public Class CutDetailReportForm
             '-------------------------------------------------------------------------------
             ' 処理中メッセージ
             '-------------------------------------------------------------------------------
-            m_frmSyori = New ProgressForm(Me, True, New String() {"データ出力中"})
+            m_frmSyori = New FRM_COM09_001(Me, True, New String() {"データ出力中"})
             m_frmSyori.SetBarValue(1, 0, 0)
 
             '-------------------------------------------------------------------------------
@@ -66,7 +66,7 @@ Partial Public Class CutDetailReportForm
 
             '前画面に戻る
             '■画面遷移    -->前頁
-            AppGlobals.FK01_FncToTopGamen(Me.Handle, PO_ErrMsg)
+            FK01.FK01_FncToTopGamen(Me.Handle, PO_ErrMsg)
 
             m_frmSyori.Close()
             m_frmSyori = Nothing
@@ -110,15 +110,15 @@ Partial Public Class CutDetailReportForm
                 ' The bar maximum is the row count, and CountUp runs once per processed row.
                 m_frmSyori.SetBarValue(WW_DT.Rows.Count, 0, 0)
 
-                .FileName = AppGlobals.gstrXlsDirNm & "\" & m_ExcelTemplateNm
+                .FileName = FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm
                 .Report.Start(ReportMode.Speed, "切断明細表")
                 .Report.File()
                 .Page.Start(m_curJoken.DesignSheetNm, "1")
 
                 .Page.Repeat(1, m_curJoken.PageRowCount)
                 ' KaiPageHyo writes the same header on every later page, so change both together.
-                .Cell("**会社コード", 0, 0).Value = AppGlobals.gstrKaiCd
-                .Cell("**会社略名", 0, 0).Value = AppGlobals.gstrKaiRyk
+                .Cell("**会社コード", 0, 0).Value = FK01.gstrKaiCd
+                .Cell("**会社略名", 0, 0).Value = FK01.gstrKaiRyk
                 If m_curJoken.KaiPage Then
                     .Cell("**グループコード", 0, 0).Value = m_preKey(1)
                     .Cell("**グループ名", 0, 0).Value = m_keyNm(1)
@@ -289,8 +289,8 @@ Partial Public Class CutDetailReportForm
             If PI_MustKaiPage Or (WW_CV_Y >= m_curJoken.PageRowCount Or WW_CV_Y + m_curJoken.LineCount > m_curJoken.PageRowCount) Then
                 .Page.Next(True)
                 .Page.Repeat(1, m_curJoken.PageRowCount)
-                .Cell("**会社コード", 0, 0).Value = AppGlobals.gstrKaiCd
-                .Cell("**会社略名", 0, 0).Value = AppGlobals.gstrKaiRyk
+                .Cell("**会社コード", 0, 0).Value = FK01.gstrKaiCd
+                .Cell("**会社略名", 0, 0).Value = FK01.gstrKaiRyk
                 If m_curJoken.KaiPage Then
                     .Cell("**グループコード", 0, 0).Value = m_preKey(1)
                     .Cell("**グループ名", 0, 0).Value = m_keyNm(1)
@@ -374,35 +374,35 @@ Partial Public Class CutDetailReportForm
                             .Cell("**項目", cv_X, cv_Y).Attr.Format = "#,##0"
                         Case enmCellType.Tnk
                             .Cell("**項目", cv_X, cv_Y).Attr.HorizontalAlignment = AdvanceSoftware.VBReport.HorizontalAlignment.Right
-                            .Cell("**項目", cv_X, cv_Y).Attr.Format = AppGlobals.gstrFmtTankaSyosuDisp
+                            .Cell("**項目", cv_X, cv_Y).Attr.Format = FK01.gstrFmtTankaSyosuDisp
                         Case enmCellType.Sur
                             .Cell("**項目", cv_X, cv_Y).Attr.HorizontalAlignment = AdvanceSoftware.VBReport.HorizontalAlignment.Right
-                            .Cell("**項目", cv_X, cv_Y).Attr.Format = AppGlobals.gstrFmtSurSyosuDisp
+                            .Cell("**項目", cv_X, cv_Y).Attr.Format = FK01.gstrFmtSurSyosuDisp
                         Case enmCellType.Jur
                             .Cell("**項目", cv_X, cv_Y).Attr.HorizontalAlignment = AdvanceSoftware.VBReport.HorizontalAlignment.Right
-                            .Cell("**項目", cv_X, cv_Y).Attr.Format = AppGlobals.gstrFmtJurSyosuDisp
+                            .Cell("**項目", cv_X, cv_Y).Attr.Format = FK01.gstrFmtJurSyosuDisp
                         Case enmCellType.Sunpou
                             .Cell("**項目", cv_X, cv_Y).Attr.HorizontalAlignment = AdvanceSoftware.VBReport.HorizontalAlignment.Right
-                            .Cell("**項目", cv_X, cv_Y).Attr.Format = AppGlobals.gstrFmtSunpouSyosuDisp
+                            .Cell("**項目", cv_X, cv_Y).Attr.Format = FK01.gstrFmtSunpouSyosuDisp
                         Case enmCellType.TaniJur
                             .Cell("**項目", cv_X, cv_Y).Attr.HorizontalAlignment = AdvanceSoftware.VBReport.HorizontalAlignment.Right
-                            .Cell("**項目", cv_X, cv_Y).Attr.Format = AppGlobals.gstrFmtTaniJurSyosuDisp
+                            .Cell("**項目", cv_X, cv_Y).Attr.Format = FK01.gstrFmtTaniJurSyosuDisp
                         Case enmCellType.Hijyu
                             .Cell("**項目", cv_X, cv_Y).Attr.HorizontalAlignment = AdvanceSoftware.VBReport.HorizontalAlignment.Right
-                            .Cell("**項目", cv_X, cv_Y).Attr.Format = AppGlobals.gstrFmtHijyuSyosuDisp
+                            .Cell("**項目", cv_X, cv_Y).Attr.Format = FK01.gstrFmtHijyuSyosuDisp
                     End Select
 
                     ' Only the last column of each display line wraps: Hyoji_1 on Y = 1 and
                     ' Hyoji_2 on Y = 2.
-                    If (cellDef.pt.Y = 1 AndAlso cellDef.pt.X = m_curJoken.Hyoji_1.Count - 1) _
-                        OrElse (cellDef.pt.Y = 2 AndAlso cellDef.pt.X = m_curJoken.Hyoji_2.Count - 1) Then
+                    If (cellDef.pt.Y = 1 AndAlso cellDef.pt.X = m_curJoken.DisplayLine1Items.Count - 1) _
+                        OrElse (cellDef.pt.Y = 2 AndAlso cellDef.pt.X = m_curJoken.DisplayLine2Items.Count - 1) Then
                         .Cell("**項目", cv_X, cv_Y).Attr.WrapText = True
                     End If
 
                     If cellDef.fieldNm <> "" Then
                         Select Case cellDef.format
                             Case enmOutFormat.day
-                                .Cell("**項目", cv_X, cv_Y).Value = DateHelper.Com06_DayFmt(DateHelper.Com06_99toDD(CStr(PI_row(cellDef.fieldNm))))
+                                .Cell("**項目", cv_X, cv_Y).Value = Com06.Com06_DayFmt(Com06.Com06_99toDD(CStr(PI_row(cellDef.fieldNm))))
 
                             Case Else
                                 Select Case cellDef.cellType
@@ -508,12 +508,12 @@ Partial Public Class CutDetailReportForm
                         Select Case cellDef.fieldNm
                             Case "INSU"
                                 .Cell("**項目", cv_X, cv_Y).Attr.HorizontalAlignment = AdvanceSoftware.VBReport.HorizontalAlignment.Right
-                                .Cell("**項目", cv_X, cv_Y).Attr.Format = AppGlobals.gstrFmtSurSyosuDisp
+                                .Cell("**項目", cv_X, cv_Y).Attr.Format = FK01.gstrFmtSurSyosuDisp
                                 .Cell("**項目", cv_X, cv_Y).Value = _groupTotals(PI_KeyNo).Insu
 
                             Case "JUR"
                                 .Cell("**項目", cv_X, cv_Y).Attr.HorizontalAlignment = AdvanceSoftware.VBReport.HorizontalAlignment.Right
-                                .Cell("**項目", cv_X, cv_Y).Attr.Format = AppGlobals.gstrFmtSurSyosuDisp
+                                .Cell("**項目", cv_X, cv_Y).Attr.Format = FK01.gstrFmtSurSyosuDisp
                                 .Cell("**項目", cv_X, cv_Y).Value = _groupTotals(PI_KeyNo).Weight
 
                             Case "TARGET_KIN"
@@ -532,7 +532,7 @@ Partial Public Class CutDetailReportForm
                 ' and level 3 has three.
                 .Cell("B" & WW_DataRow).Value = New String(ChrW(&H3000), PI_KeyNo) & m_keyNm(PI_KeyNo) & " 計"
                 .Cell("B" & WW_DataRow & ":D" & WW_DataRow).Attr.MergeCells = True
-                .Pos(1, WW_DataRow - 1, m_curJoken.Hyoji_1.Count + 1, WW_DataRow - 1).Attr.FontStyle = AdvanceSoftware.VBReport.FontStyle.Bold
+                .Pos(1, WW_DataRow - 1, m_curJoken.DisplayLine1Items.Count + 1, WW_DataRow - 1).Attr.FontStyle = AdvanceSoftware.VBReport.FontStyle.Bold
 
                 '-------------------------------------------------------------------------------
                 '計線出力

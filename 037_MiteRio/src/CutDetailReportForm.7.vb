@@ -1,66 +1,66 @@
 Partial Public Class CutDetailReportForm
-    Inherits BaseListForm
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' Builds the list of columns offered for export. The order of Add calls sets the list order,
     ''' and some entries exist only when the matching setting is on or a name is configured.
     ''' </summary>
     Private Sub SubSetExportCol_Pivt()
-        Dim typWork As ExportDefinitions.gtypExpCol
+        Dim typWork As FK12.gtypExpCol
 
         '//初期化
-        gusrFK12_ColPivt = New List(Of ExportDefinitions.gtypExpCol)
+        gusrFK12_ColPivt = New List(Of FK12.gtypExpCol)
 
-        typWork = New ExportDefinitions.gtypExpCol
+        typWork = New FK12.gtypExpCol
         typWork.JpnColNm = "切断データNo"
         typWork.SqlColNm = "CUT.DATA_NO "
         typWork.SaveColNm = "DATA_NO"
         typWork.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColPivt.Add(typWork)
 
-        typWork = New ExportDefinitions.gtypExpCol
+        typWork = New FK12.gtypExpCol
         typWork.JpnColNm = "伝票No"
         typWork.SqlColNm = "CUT.DEN_NO "
         typWork.SaveColNm = "DEN_NO"
         typWork.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColPivt.Add(typWork)
 
-        typWork = New ExportDefinitions.gtypExpCol
+        typWork = New FK12.gtypExpCol
         typWork.JpnColNm = "決算年月日"
         typWork.SqlColNm = "CUT.SETL_YMD "
         typWork.SaveColNm = "SETL_YMD"
         typWork.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColPivt.Add(typWork)
 
-        typWork = New ExportDefinitions.gtypExpCol
+        typWork = New FK12.gtypExpCol
         typWork.JpnColNm = "月次締切日"
         typWork.SqlColNm = "CUT.MON_SIMYMD "
         typWork.SaveColNm = "MON_SIMYMD"
         typWork.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColPivt.Add(typWork)
 
-        typWork = New ExportDefinitions.gtypExpCol
+        typWork = New FK12.gtypExpCol
         typWork.JpnColNm = "伝票年月"
         typWork.SqlColNm = "CONVERT(CHAR(6), CUT.DEN_YMD) AS DEN_YM "
         typWork.SaveColNm = "DEN_YM"
         typWork.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColPivt.Add(typWork)
 
-        typWork = New ExportDefinitions.gtypExpCol
+        typWork = New FK12.gtypExpCol
         typWork.JpnColNm = "伝票日付"
         typWork.SqlColNm = "CUT.DEN_YMD "
         typWork.SaveColNm = "DEN_YMD"
         typWork.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColPivt.Add(typWork)
 
-        typWork = New ExportDefinitions.gtypExpCol
+        typWork = New FK12.gtypExpCol
         typWork.JpnColNm = "受注No"
         typWork.SqlColNm = "CUT.JYU_NO "
         typWork.SaveColNm = "JYU_NO"
         typWork.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColPivt.Add(typWork)
 
-        typWork = New ExportDefinitions.gtypExpCol
+        typWork = New FK12.gtypExpCol
         typWork.JpnColNm = "受注行No"
         ' The joined order line may be missing, so a blank is used instead of NULL.
         typWork.SqlColNm = "IsNull(JB.LINE_NO, '') AS JYU_LINE_NO"
@@ -68,7 +68,7 @@ Partial Public Class CutDetailReportForm
         typWork.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColPivt.Add(typWork)
 
-        typWork = New ExportDefinitions.gtypExpCol
+        typWork = New FK12.gtypExpCol
         typWork.JpnColNm = "担当コード・担当略名"
         ' IsNull on the name keeps the concatenation from becoming NULL when no name row matches;
         ' the code alone still shows.
@@ -77,49 +77,49 @@ Partial Public Class CutDetailReportForm
         typWork.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColPivt.Add(typWork)
 
-        typWork = New ExportDefinitions.gtypExpCol
+        typWork = New FK12.gtypExpCol
         typWork.JpnColNm = "部課コード・部課略名"
         typWork.SqlColNm = "(BK.BUKA_CD + ' ' + IsNull(BK.BUKA_RM, '')) AS BUKA_CD_RM "
         typWork.SaveColNm = "BUKA_CD_RM"
         typWork.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColPivt.Add(typWork)
 
-        typWork = New ExportDefinitions.gtypExpCol
+        typWork = New FK12.gtypExpCol
         typWork.JpnColNm = "事業所コード・事業所略名"
         typWork.SqlColNm = "(JG.JIGYOU_CD + ' ' + IsNull(JG.JIGYOU_RM, '')) AS JIGYOU_CD_RM "
         typWork.SaveColNm = "JIGYOU_CD_RM"
         typWork.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColPivt.Add(typWork)
 
-        typWork = New ExportDefinitions.gtypExpCol
+        typWork = New FK12.gtypExpCol
         typWork.JpnColNm = "商品コード・商品略名"
         typWork.SqlColNm = "(CUT.HIN_CD + ' '  + HN.HIN_RM) AS HIN_CD_RM "
         typWork.SaveColNm = "HIN_CD_RM"
         typWork.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColPivt.Add(typWork)
 
-        typWork = New ExportDefinitions.gtypExpCol
+        typWork = New FK12.gtypExpCol
         typWork.JpnColNm = gstrKIKAKU_TITLE
         typWork.SqlColNm = "CUT.HIN_NM2 "
         typWork.SaveColNm = "HIN_NM2"
         typWork.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColPivt.Add(typWork)
 
-        typWork = New ExportDefinitions.gtypExpCol
+        typWork = New FK12.gtypExpCol
         typWork.JpnColNm = "明細行No"
         typWork.SqlColNm = "CUT.LINE_NO "
         typWork.SaveColNm = "LINE_NO"
         typWork.XlsDataType = enmExpExcelFormat.xlGeneral
         gusrFK12_ColPivt.Add(typWork)
 
-        typWork = New ExportDefinitions.gtypExpCol
+        typWork = New FK12.gtypExpCol
         typWork.JpnColNm = "伝区・伝区略称"
         typWork.SqlColNm = "(CUT.DENKU_CD + ' ' + DN.DENKU_RM) AS DENKU_CD_NM "
         typWork.SaveColNm = "DENKU_CD_NM"
         typWork.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColPivt.Add(typWork)
 
-        typWork = New ExportDefinitions.gtypExpCol
+        typWork = New FK12.gtypExpCol
         typWork.JpnColNm = "伝区略称"
         typWork.SqlColNm = "DN.DENKU_RM "
         typWork.SaveColNm = "DENKU_RM"
@@ -136,7 +136,7 @@ Partial Public Class CutDetailReportForm
         gusrFK12_ColPivt.Add(typWork)
 
         '//寸法２
-        typWork = New ExportDefinitions.gtypExpCol
+        typWork = New FK12.gtypExpCol
         typWork.JpnColNm = "寸法２"
         typWork.SqlColNm = "CUT.SUNPOU_2 "
         typWork.SaveColNm = "SUNPOU_2"
@@ -147,7 +147,7 @@ Partial Public Class CutDetailReportForm
 
         '//寸法３
         If gunyUSE_SUNPOU_3 <> 0 Then
-            typWork = New ExportDefinitions.gtypExpCol
+            typWork = New FK12.gtypExpCol
             typWork.JpnColNm = "寸法３"
             typWork.SqlColNm = "CUT.SUNPOU_3 "
             typWork.SaveColNm = "SUNPOU_3"
@@ -158,7 +158,7 @@ Partial Public Class CutDetailReportForm
         End If
 
         '//寸法４
-        typWork = New ExportDefinitions.gtypExpCol
+        typWork = New FK12.gtypExpCol
         typWork.JpnColNm = "長さ"
         typWork.SqlColNm = "CUT.SUNPOU_4 "
         typWork.SaveColNm = "SUNPOU_4"
@@ -167,7 +167,7 @@ Partial Public Class CutDetailReportForm
         typWork.SyosuKeta = 2
         gusrFK12_ColPivt.Add(typWork)
 
-        typWork = New ExportDefinitions.gtypExpCol
+        typWork = New FK12.gtypExpCol
         typWork.JpnColNm = "倉庫コード・倉庫略名"
         typWork.SqlColNm = "(CUT.SOUKO_CD + ' ' + SO.SOUKO_RM) AS SOUKO_CD_RM "
         typWork.SaveColNm = "SOUKO_CD_RM"
@@ -176,21 +176,21 @@ Partial Public Class CutDetailReportForm
 
         ' The lot columns are offered only when lots are required.
         If gunyLOT_YOUHI = genmLotYouhi.Need Then
-            typWork = New ExportDefinitions.gtypExpCol
+            typWork = New FK12.gtypExpCol
             typWork.JpnColNm = "LOTNo"
             typWork.SqlColNm = "CUT.LOT_NO "
             typWork.SaveColNm = "LOT_NO"
             typWork.XlsDataType = enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(typWork)
 
-            typWork = New ExportDefinitions.gtypExpCol
+            typWork = New FK12.gtypExpCol
             typWork.JpnColNm = "LOT連番"
             typWork.SqlColNm = "CUT.LOT_RENBAN "
             typWork.SaveColNm = "LOT_RENBAN"
             typWork.XlsDataType = enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(typWork)
 
-            typWork = New ExportDefinitions.gtypExpCol
+            typWork = New FK12.gtypExpCol
             typWork.JpnColNm = "LOT区分"
             ' LOT_FL 0 shows as a normal item, and any other value shows as a lot item.
             typWork.SqlColNm = "(CASE WHEN HN.LOT_FL=0 THEN '通常商品' ELSE 'LOT商品' END ) AS LOT_FL "
@@ -199,7 +199,7 @@ Partial Public Class CutDetailReportForm
             gusrFK12_ColPivt.Add(typWork)
         End If
 
-        typWork = New ExportDefinitions.gtypExpCol
+        typWork = New FK12.gtypExpCol
         typWork.JpnColNm = "単位重量"
         typWork.SqlColNm = "CUT.TANI_JUR "
         typWork.SaveColNm = "TANI_JUR"
@@ -209,7 +209,7 @@ Partial Public Class CutDetailReportForm
         typWork.SyosuKeta = 6
         gusrFK12_ColPivt.Add(typWork)
 
-        typWork = New ExportDefinitions.gtypExpCol
+        typWork = New FK12.gtypExpCol
         typWork.JpnColNm = "員数"
         typWork.SqlColNm = "CUT.INSU "
         typWork.SaveColNm = "INSU"
@@ -218,7 +218,7 @@ Partial Public Class CutDetailReportForm
         typWork.SyosuKeta = gKetaSUR_SYOSU_DISP
         gusrFK12_ColPivt.Add(typWork)
 
-        typWork = New ExportDefinitions.gtypExpCol
+        typWork = New FK12.gtypExpCol
         typWork.JpnColNm = "重量"
         typWork.SqlColNm = "CUT.JUR "
         typWork.SaveColNm = "JUR"
@@ -227,7 +227,7 @@ Partial Public Class CutDetailReportForm
         typWork.SyosuKeta = gKetaJUR_SYOSU_DISP
         gusrFK12_ColPivt.Add(typWork)
 
-        typWork = New ExportDefinitions.gtypExpCol
+        typWork = New FK12.gtypExpCol
         typWork.JpnColNm = "原単価区分"
         ' The ZEIKIN item always shows a blank cost-price category.
         typWork.SqlColNm = "CASE CUT.HIN_CD WHEN 'ZEIKIN' THEN '' ELSE CUT.G_TANKA_KBN END G_TANKA_KBN  "
@@ -235,7 +235,7 @@ Partial Public Class CutDetailReportForm
         typWork.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColPivt.Add(typWork)
 
-        typWork = New ExportDefinitions.gtypExpCol
+        typWork = New FK12.gtypExpCol
         typWork.JpnColNm = "原価単価"
         typWork.SqlColNm = "CUT.GENTANKA "
         typWork.SaveColNm = "GENTANKA"
@@ -244,7 +244,7 @@ Partial Public Class CutDetailReportForm
         typWork.SyosuKeta = gKetaTANKA_SYOSU_DISP
         gusrFK12_ColPivt.Add(typWork)
 
-        typWork = New ExportDefinitions.gtypExpCol
+        typWork = New FK12.gtypExpCol
         typWork.JpnColNm = "金額"
         typWork.SqlColNm = " CUT.GENKA "
         typWork.SaveColNm = "GENKA"
@@ -254,14 +254,14 @@ Partial Public Class CutDetailReportForm
         typWork.FormatStr = "#,##0"
         gusrFK12_ColPivt.Add(typWork)
 
-        typWork = New ExportDefinitions.gtypExpCol
+        typWork = New FK12.gtypExpCol
         typWork.JpnColNm = "備考"
         typWork.SqlColNm = "CUT.BIKOU "
         typWork.SaveColNm = "BIKOU"
         typWork.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColPivt.Add(typWork)
 
-        typWork = New ExportDefinitions.gtypExpCol
+        typWork = New FK12.gtypExpCol
         typWork.JpnColNm = "入力担当者コード"
         typWork.SqlColNm = "CUT.INPMAN "
         typWork.SaveColNm = "INPMAN"
@@ -271,7 +271,7 @@ Partial Public Class CutDetailReportForm
         ' Each item category column is offered only when its name is configured, and that name
         ' follows "商品区分." in the header.
         If gstrHIN_KBN1 <> "" Then
-            typWork = New ExportDefinitions.gtypExpCol
+            typWork = New FK12.gtypExpCol
             typWork.JpnColNm = "商品区分." + gstrHIN_KBN1
             typWork.SqlColNm = "HN.HIN_KBN1 "
             typWork.SaveColNm = "HIN_KBN1"
@@ -279,7 +279,7 @@ Partial Public Class CutDetailReportForm
             gusrFK12_ColPivt.Add(typWork)
         End If
         If gstrHIN_KBN2 <> "" Then
-            typWork = New ExportDefinitions.gtypExpCol
+            typWork = New FK12.gtypExpCol
             typWork.JpnColNm = "商品区分." + gstrHIN_KBN2
             typWork.SqlColNm = "HN.HIN_KBN2 "
             typWork.SaveColNm = "HIN_KBN2"
@@ -287,7 +287,7 @@ Partial Public Class CutDetailReportForm
             gusrFK12_ColPivt.Add(typWork)
         End If
         If gstrHIN_KBN3 <> "" Then
-            typWork = New ExportDefinitions.gtypExpCol
+            typWork = New FK12.gtypExpCol
             typWork.JpnColNm = "商品区分." + gstrHIN_KBN3
             typWork.SqlColNm = "HN.HIN_KBN3 "
             typWork.SaveColNm = "HIN_KBN3"
@@ -295,7 +295,7 @@ Partial Public Class CutDetailReportForm
             gusrFK12_ColPivt.Add(typWork)
         End If
         If gstrHIN_KBN4 <> "" Then
-            typWork = New ExportDefinitions.gtypExpCol
+            typWork = New FK12.gtypExpCol
             typWork.JpnColNm = "商品区分." + gstrHIN_KBN4
             typWork.SqlColNm = "HN.HIN_KBN4 "
             typWork.SaveColNm = "HIN_KBN4"
@@ -303,14 +303,14 @@ Partial Public Class CutDetailReportForm
             gusrFK12_ColPivt.Add(typWork)
         End If
         If gstrHIN_KBN5 <> "" Then
-            typWork = New ExportDefinitions.gtypExpCol
+            typWork = New FK12.gtypExpCol
             typWork.JpnColNm = "商品区分." + gstrHIN_KBN5
             typWork.SqlColNm = "HN.HIN_KBN5 "
             typWork.SaveColNm = "HIN_KBN5"
             typWork.XlsDataType = enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(typWork)
         End If
-        typWork = New ExportDefinitions.gtypExpCol
+        typWork = New FK12.gtypExpCol
         ' The header uses the configured name twice; name X gives "Xｺｰﾄﾞ・X名".
         typWork.JpnColNm = gstrHIN_BNR1 + "ｺｰﾄﾞ・" + gstrHIN_BNR1 + "名"
         ' IsNull keeps the code visible when no category-name row matches.
@@ -319,35 +319,35 @@ Partial Public Class CutDetailReportForm
         typWork.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColPivt.Add(typWork)
 
-        typWork = New ExportDefinitions.gtypExpCol
+        typWork = New FK12.gtypExpCol
         typWork.JpnColNm = gstrHIN_BNR2 + "ｺｰﾄﾞ・" + gstrHIN_BNR2 + "名"
         typWork.SqlColNm = "(HN.HIN_BNR_CD2 + ' ' + IsNull(HNB2.HIN_BNR_NM, '')) AS HIN_BNR_CD_NM2 "
         typWork.SaveColNm = "HIN_BNR_CD_NM2"
         typWork.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColPivt.Add(typWork)
 
-        typWork = New ExportDefinitions.gtypExpCol
+        typWork = New FK12.gtypExpCol
         typWork.JpnColNm = gstrHIN_BNR3 + "ｺｰﾄﾞ・" + gstrHIN_BNR3 + "名"
         typWork.SqlColNm = "(HN.HIN_BNR_CD3 + ' ' + IsNull(HNB3.HIN_BNR_NM, '')) AS HIN_BNR_CD_NM3 "
         typWork.SaveColNm = "HIN_BNR_CD_NM3"
         typWork.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColPivt.Add(typWork)
 
-        typWork = New ExportDefinitions.gtypExpCol
+        typWork = New FK12.gtypExpCol
         typWork.JpnColNm = gstrHIN_BNR4 + "ｺｰﾄﾞ・" + gstrHIN_BNR4 + "名"
         typWork.SqlColNm = "(HN.HIN_BNR_CD4 + ' ' + IsNull(HNB4.HIN_BNR_NM, '')) AS HIN_BNR_CD_NM4 "
         typWork.SaveColNm = "HIN_BNR_CD_NM4"
         typWork.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColPivt.Add(typWork)
 
-        typWork = New ExportDefinitions.gtypExpCol
+        typWork = New FK12.gtypExpCol
         typWork.JpnColNm = gstrHIN_BNR5 + "ｺｰﾄﾞ・" + gstrHIN_BNR5 + "名"
         typWork.SqlColNm = "(HN.HIN_BNR_CD5 + ' ' + IsNull(HNB5.HIN_BNR_NM, '')) AS HIN_BNR_CD_NM5 "
         typWork.SaveColNm = "HIN_BNR_CD_NM5"
         typWork.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColPivt.Add(typWork)
 
-        typWork = New ExportDefinitions.gtypExpCol
+        typWork = New FK12.gtypExpCol
         typWork.JpnColNm = gstrHIN_BNR6 + "ｺｰﾄﾞ・" + gstrHIN_BNR6 + "名"
         typWork.SqlColNm = "(HN.HIN_BNR_CD6 + ' ' + IsNull(HNB6.HIN_BNR_NM, '')) AS HIN_BNR_CD_NM6 "
         typWork.SaveColNm = "HIN_BNR_CD_NM6"
@@ -513,13 +513,13 @@ Partial Public Class CutDetailReportForm
 
     Private Sub cboJoken_DropDownOpening(sender As Object, e As GrapeCity.Win.Editors.DropDownOpeningEventArgs) Handles cboJoken.DropDownOpening
         Dim strWk As String : strWk = ""
-        Dim frm02 As JokenSelectionForm : frm02 = Nothing
+        Dim frm02 As FRM_FK12_002 : frm02 = Nothing
 
         Try
             ' Cancel the built-in list; the selection dialog takes its place.
             e.Cancel = True
 
-            frm02 = New JokenSelectionForm(cboJoken.Text, m_defaultJoken)
+            frm02 = New FRM_FK12_002(cboJoken.Text, m_defaultJoken)
 
             If frm02.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
 

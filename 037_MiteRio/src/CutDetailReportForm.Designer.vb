@@ -1,5 +1,5 @@
 Partial Class CutDetailReportForm
-    Inherits BaseListForm
+    Inherits FRM_COM01_001
 
     'メモ: 以下のプロシージャは Windows フォーム デザイナーで必要です。
     'Windows フォーム デザイナーを使用して変更できます。  
@@ -195,14 +195,14 @@ Partial Class CutDetailReportForm
         Me.txtTanCd.orgLabelNm1 = Nothing
         Me.txtTanCd.orgLabelNm2 = Nothing
         Me.txtTanCd.orgLabelRm = Me.lblTanRm
-        Me.txtTanCd.orgNeedHinKouseihinFl = OrderSearchLib.FK02Hin_KanseihinParam.All
-        Me.txtTanCd.orgNeedHinKouseihinFlLock = OrderSearchLib.FK02Hin_KanseihinParam.All
-        Me.txtTanCd.orgNeedHinLotFl = OrderSearchLib.FK02Hin_LotFlParam.All
-        Me.txtTanCd.orgNeedHinLotLock = OrderSearchLib.FK02Hin_LotFlParam.All
+        Me.txtTanCd.orgNeedHinKouseihinFl = FK02.FK02Hin_KanseihinParam.All
+        Me.txtTanCd.orgNeedHinKouseihinFlLock = FK02.FK02Hin_KanseihinParam.All
+        Me.txtTanCd.orgNeedHinLotFl = FK02.FK02Hin_LotFlParam.All
+        Me.txtTanCd.orgNeedHinLotLock = FK02.FK02Hin_LotFlParam.All
         Me.txtTanCd.orgNeedKeyDownSansyo = True
         Me.txtTanCd.orgNeedValidCheck = True
         Me.txtTanCd.orgNeedZaikoYou = False
-        Me.txtTanCd.orgSiyoFlg = OrderSearchLib.UsageKind.SiyoAll
+        Me.txtTanCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTanCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Tanto
         Me.txtTanCd.Size = New System.Drawing.Size(55, 19)
         Me.txtTanCd.TabIndex = 6

@@ -2,7 +2,7 @@ Imports System.Text
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class CutDetailReportForm
-    Inherits BaseListForm
+    Inherits FRM_COM01_001
 
     'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
     <System.Diagnostics.DebuggerNonUserCode()> _
@@ -68,7 +68,7 @@ Partial Public Class CutDetailReportForm
     Private Const C_STYLENAME_HIJYU As String = "styHijyu"                          ' 比重
 
     Private Const C_NSKINP_PGID As String = "D63"                               ' 日計入力のプログラムID
-    Private Const C_NSKINP_EXENAME As String = "SeldaFen_D63.exe"          ' 実行ファイル名
+    Private Const C_NSKINP_EXENAME As String = "FkHb_D63.exe"          ' 実行ファイル名
 
     ''' <summary>エクスポートフォーマットファイル名定数</summary>
     Private Const C_EXP_FMT_FILE_NM As String = "\wk_切断明細表ExpFmt.txt"

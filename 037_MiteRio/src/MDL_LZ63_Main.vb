@@ -52,7 +52,7 @@ Module MDL_LZ63_Main
         ''' <summary>
         ''' Same copy rule as SetItem; CAPTION is not copied.
         ''' </summary>
-        Sub CopyItem(ByRef PI_Unyo As AppGlobals.gtypUnyoInfo)
+        Sub CopyItem(ByRef PI_Unyo As FK01.gtypUnyoInfo)
 
             Me.TAN_CD = PI_Unyo.TAN_CD
             Me.PGID = PI_Unyo.PGID
@@ -68,7 +68,7 @@ Module MDL_LZ63_Main
         End Sub
     End Structure
 
-    Public m_frmSyori As ProgressForm = Nothing
+    Public m_frmSyori As FRM_COM09_001 = Nothing
     Public m_curJoken As CutDetailReport.Joken        '条件クラス
     Public m_DefaultJokenCount As Integer
 
@@ -125,11 +125,11 @@ Module MDL_LZ63_Main
             Application.EnableVisualStyles()
             Application.SetCompatibleTextRenderingDefault(False)
 
-            AppGlobals.gstrPgID = C_PG_ID '共通関数のプログラムIDをセットＧデバック用
+            FK01.gstrPgID = C_PG_ID '共通関数のプログラムIDをセットＧデバック用
             ' A nonzero result ends startup without Finalize; any text left in strMsg is shown by
             ' the Finally block.
-            If AppGlobals.FK01_Initialize(True, strMsg) <> 0 Then Exit Sub '共通関数の初期処理を呼び出し
-            AppGlobals.FK01_WriteOpeLog("起動", "")
+            If FK01.FK01_Initialize(True, strMsg) <> 0 Then Exit Sub '共通関数の初期処理を呼び出し
+            FK01.FK01_WriteOpeLog("起動", "")
 
             Using MainForm As New CutDetailReportForm
                 ' A form whose DialogResult is already Abort after construction is disposed
@@ -138,7 +138,7 @@ Module MDL_LZ63_Main
                     Application.Run(MainForm)
                 End If
             End Using
-            AppGlobals.FK01_Finalize()
+            FK01.FK01_Finalize()
 
         Catch ex As Exception
             ' Frame 0 is Main itself, so this names Main, not the method that threw.

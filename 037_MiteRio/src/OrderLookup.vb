@@ -60,6 +60,8 @@ Public Module OrderLookup
 				End If
 			End If
 			m_SansyoForm.ShowDialog(PI_OwnerForm)
+			'Mono: 隠して閉じたダイアログの後も呼び出し元の画面を使えるようにする
+			PI_OwnerForm.Enabled = True
 			'********************
 			'* 値の取得
 			'********************

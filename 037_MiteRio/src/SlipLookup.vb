@@ -149,6 +149,8 @@ Public Module SlipLookup
         End If
       End If
       m_SansyoForm.ShowDialog(PI_OwnerForm)
+      'Mono: 隠して閉じたダイアログの後も呼び出し元の画面を使えるようにする
+      PI_OwnerForm.Enabled = True
 
       If m_SansyoInfo.IsSelected Then
         ' The caller's variable is pointed at the module's list rather than filled. Initialize

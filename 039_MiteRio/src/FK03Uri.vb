@@ -315,6 +315,8 @@ Public Module FK03Uri
             'オーナーの設定では、親FormがDisposeされた場合、子供のフォームもDisposeされるので
             'オーナーの設定は行わなず、共有も無し
             m_SansyoForm.ShowDialog(PI_OwnerForm)
+            'Mono: 隠して閉じたダイアログの後も呼び出し元の画面を使えるようにする
+            PI_OwnerForm.Enabled = True
 
             '共通.参照情報を取得（選択された伝票を取得）
             If m_SansyoInfo.IsSelected = True Then

@@ -1,7 +1,7 @@
 Imports GrapeCity.Win.Editors
 
 Partial Public Class ReceiptEntryForm
-    Inherits MiteRio.CommonFormBase
+    Inherits MiteRio.FRM_COM01_001
 
 #Region "フォーム内定数定義"
 
@@ -13,7 +13,7 @@ Partial Public Class ReceiptEntryForm
 
 #Region "フォーム内プロパティ(変数)定義"
 
-    Private m_SpdRowBakcColor_Upper As Color = AppGlobals.gcolorLightBlue
+    Private m_SpdRowBakcColor_Upper As Color = FK01.gcolorLightBlue
     Private m_SpdRowBakcColor_Lower As Color = Color.White
 
     Private m_bAutoDenpyoBox As Boolean = False
@@ -109,7 +109,7 @@ Partial Public Class ReceiptEntryForm
         Try
 
             'ガイダンス表示PGの更新
-            If AppGlobals.FK01_UpdateActivePG(AppGlobals.gstrPgID, Me.Handle, strErrmsg) < 0 Then Exit Try
+            If FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, strErrmsg) < 0 Then Exit Try
 
             'ショートカットキー設定
             If Me.SetShortcutsAll(strErrmsg) <> 0 Then Exit Try
@@ -190,7 +190,7 @@ Partial Public Class ReceiptEntryForm
 
             ' This is logged after the quick display so it records the slip number and customer
             ' code actually shown.
-            AppGlobals.FK01_WriteOpeLog("表示", "売上No: " & txtDenNo.Text & ", 得意先コード: " & lblTokskCd.Text)
+            FK01.FK01_WriteOpeLog("表示", "売上No: " & txtDenNo.Text & ", 得意先コード: " & lblTokskCd.Text)
 
             bFormShow = True
 
@@ -280,7 +280,7 @@ Partial Public Class ReceiptEntryForm
             Call FK03Uri.EndSansyo()
 
             '操作ログ
-            AppGlobals.FK01_WriteOpeLog("終了", "")
+            FK01.FK01_WriteOpeLog("終了", "")
 
             '前回画面表示状態保存
             Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "WindowState", CInt(Me.WindowState))
@@ -292,7 +292,7 @@ Partial Public Class ReceiptEntryForm
             ' Handle 0 means no calling screen was named at launch.
             If m_Yobidasimoto_Handle <> 0 Then
                 Dim hWnd As IntPtr = CType(m_Yobidasimoto_Handle, IntPtr)
-                Call AppGlobals.FK01_FncToTopGamenEx(hWnd, "")
+                Call FK01.FK01_FncToTopGamenEx(hWnd, "")
             End If
 
         Catch ex As Exception
@@ -327,7 +327,7 @@ Partial Public Class ReceiptEntryForm
 
         ' While a drop-down is open from the keyboard, Enter belongs to the drop-down and must not
         ' move the focus.
-        If ControlUtil.GetCustomControlIsDroppedDown(sender) Then Exit Sub 'キーでドロップダウンを操作中の場合
+        If CtlDef.GetCustomControlIsDroppedDown(sender) Then Exit Sub 'キーでドロップダウンを操作中の場合
 
         Select Case e.KeyCode
 

@@ -1,5 +1,5 @@
 Partial Public Class ReceiptEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     Private Structure SlipHeader
         '売上本体(t_uridenp1)
@@ -16,8 +16,8 @@ Partial Public Class ReceiptEntryForm
         Public TOKSK_NM1 As String        '得意先(請求先)名1
         Public TOKSK_NM2 As String        '得意先(請求先)名2
         Public GOTANTOU As String         '午前/午後担当
-        Public GENKAKE_FL As FormDefinitions.genmGenKakeFl   '現掛区分
-        Public TAX_PROC_FL As FormDefinitions.genmTaxProcFl  '消費税処理区分
+        Public GENKAKE_FL As FKDef.genmGenKakeFl   '現掛区分
+        Public TAX_PROC_FL As FKDef.genmTaxProcFl  '消費税処理区分
         Public JDATA_NO As Integer        'ジャーナル番号
         Public JYU_NO As String           '受注番号
         Public TOKSK_TNO As String        '得意先(請求先)担当者番号
@@ -35,15 +35,15 @@ Partial Public Class ReceiptEntryForm
         Public ADR2 As String            '住所1,住所2
         Public TELNO As String            '電話番号
         Public SIME_YMD As String         '締め日付(yyyymmdd)
-        Public KEIJO_FL As FormDefinitions.genmKeijoFl   '計上区分
+        Public KEIJO_FL As FKDef.genmKeijoFl   '計上区分
         Public TEKI_CD As String          '摘要コード
         Public TEKI_NM1 As String         '摘要名1
         Public TEKI_NM2 As String         '摘要名2
         Public MEMO As String             'メモ
         Public DEN_FL As Integer          '伝票区分(少額区分)
-        Public TENSO_FL As FormDefinitions.genmTensoFl   '転送区分
+        Public TENSO_FL As FKDef.genmTensoFl   '転送区分
         Public SEIQ_FL As Integer        '請求区分
-        Public LOG_FL As FormDefinitions.genmLogKbn      'ログ区分
+        Public LOG_FL As FKDef.genmLogKbn      'ログ区分
         Public MNT_PG_ID As String        '保守_プログラムID
         Public MNT_PC_NM As String        '保守_PC名
         Public MNT_YMD As String          '保守_更新日時

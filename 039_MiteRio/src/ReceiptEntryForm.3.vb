@@ -4,7 +4,7 @@ Imports FarPoint.Win.Spread.Model
 Imports LornefenFK
 
 Partial Public Class ReceiptEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 
     '2018/04/17 ADD 【OM】No.77 -------------------------------- START
@@ -42,7 +42,7 @@ Partial Public Class ReceiptEntryForm
         nRet = FK03Uri.ShowSansyo(Me, udtFK03Uri, FK03Uri.genmFK03InitialCond_KeijoFl.Any, False, False, FK03Uri.genmFK03UriInitialCond_LogData.Include)
         hWin = Me.Handle
         ' Brings this form back to the top after the modal lookup closes.
-        Call AppGlobals.FK01_FncToTopGamen(hWin, "")
+        Call FK01.FK01_FncToTopGamen(hWin, "")
 
         ' 0 means a row was chosen; only the first row of the result list is used.
         If nRet = 0 Then
@@ -89,7 +89,7 @@ gotoVALIDATE:
         If Trim(txtDenNo.Text) = "" Then
             nRet = FK03Uri.ShowSansyo(Me, udtFK03Uri, FK03Uri.genmFK03InitialCond_KeijoFl.Any, False, False, FK03Uri.genmFK03UriInitialCond_LogData.Include)
             hWin = Me.Handle
-            Call AppGlobals.FK01_FncToTopGamen(hWin, "")
+            Call FK01.FK01_FncToTopGamen(hWin, "")
 
             If nRet = 0 Then
                 With udtFK03Uri(0)
@@ -399,9 +399,9 @@ gotoVALIDATE:
             If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_INTEGER, 0, -999999999, 999999999, False, PO_ErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, LeadingZero.UseRegional) <> 0 Then GoTo EXITPROC
             '2018/02/07 ADD 【OM】No.67,68-----------------------------------------END#
 
-            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_SUR, AppGlobals.gKetaSUR_SYOSU_DISP, -9999999, 9999999, True, PO_ErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, LeadingZero.UseRegional) <> 0 Then GoTo EXITPROC
-            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_JUR, AppGlobals.gKetaJUR_SYOSU_DISP, -9999999, 9999999, True, PO_ErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, LeadingZero.UseRegional) <> 0 Then GoTo EXITPROC
-            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_NAGASA, AppGlobals.gKetaNAGASA_SYOSU_DISP, -9999999, 9999999, True, PO_ErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, LeadingZero.UseRegional) <> 0 Then GoTo EXITPROC
+            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_SUR, FK01.gKetaSUR_SYOSU_DISP, -9999999, 9999999, True, PO_ErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, LeadingZero.UseRegional) <> 0 Then GoTo EXITPROC
+            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_JUR, FK01.gKetaJUR_SYOSU_DISP, -9999999, 9999999, True, PO_ErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, LeadingZero.UseRegional) <> 0 Then GoTo EXITPROC
+            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_NAGASA, FK01.gKetaNAGASA_SYOSU_DISP, -9999999, 9999999, True, PO_ErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, LeadingZero.UseRegional) <> 0 Then GoTo EXITPROC
             ' Unit weight shows 6 decimals with a range from 0 to 999999.999999. Negative values
             ' fall outside this range.
             If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_TANIJUR, 6, 0, 999999.999999, True, PO_ErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, LeadingZero.UseRegional) <> 0 Then GoTo EXITPROC
@@ -497,59 +497,59 @@ EXITPROC:
 
                     Select Case i
 
-                        '// 番号
-                        Case SpreadFieldId.no
+                        '// 切断区分
+                        Case SpreadFieldId.CUT_KBN
                             .Retu = 0
                             .Dan = 0
                             .RowSpan = 3                                                    '行結合
                             .CellStyleNm = C_STYLENAME_TEXT_MID             '//文字（中央）
                             .ValueAsNewRow = 0
 
-                            '//入荷日
-                        Case SpreadFieldId.NYUKA_DATE
+                            '// 受注№
+                        Case SpreadFieldId.JYU_NO
                             .Retu = 1
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT_RIGHT
                             .ValueAsNewRow = ""
 
-                            '// 入荷単位
-                        Case SpreadFieldId.NYUKA_TANI
+                            '// 受注行№
+                        Case SpreadFieldId.JLINE_NO
                             .Retu = 1
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT_RIGHT
                             .ValueAsNewRow = ""
 
-                            '// 倉庫
-                        Case SpreadFieldId.SOUKO_NM
+                            '// 伝区
+                        Case SpreadFieldId.DENKU_RM
                             .Retu = 2
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                            '// 入荷区№
-                        Case SpreadFieldId.NYUKA_KBN_NO
+                            '// 商品コード
+                        Case SpreadFieldId.HIN_CD
                             .Retu = 3
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                            '// スカラー番号
-                        Case SpreadFieldId.SCL_NO
+                            '// 倉庫
+                        Case SpreadFieldId.SOUKO_RM
                             .Retu = 4
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
                             '2018/03/12 追加------------------- START
-                            '// 送り状NO
-                        Case SpreadFieldId.OKR_NO
+                            '// LOT№
+                        Case SpreadFieldId.LOT_NO
                             .Retu = 5
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                            '// デバンタNO
-                        Case SpreadFieldId.DEBANTA_NO
+                            '// LOT連番
+                        Case SpreadFieldId.LOT_RENBAN
                             .Retu = 5
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT_RIGHT
@@ -557,93 +557,93 @@ EXITPROC:
 
                             '2018/03/12 追加-------------------  END
 
-                            '// ｼｽﾃﾑ№
-                        Case SpreadFieldId.SYSTEM_NO
+                            '// 規格
+                        Case SpreadFieldId.KIKAKU
                             .Retu = 3
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                            '// ｺｰﾄﾞ
-                        Case SpreadFieldId.PRD_CD
+                            '// 品名
+                        Case SpreadFieldId.HIN_NM1
                             .Retu = 6
                             .Dan = 0
                             .ColSpan = 6
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                            '// 外径
-                        Case SpreadFieldId.SunpouShaFuKyoriGaikei
+                            '// 寸法１
+                        Case SpreadFieldId.SUNPOU_1
                             .Retu = 6
                             .Dan = 1
                             .ColSpan = 2
                             .CellStyleNm = C_STYLENAME_SUNPOU
                             .ValueAsNewRow = 0
 
-                        Case SpreadFieldId.KousaShaFuKyoriGaikei
+                        Case SpreadFieldId.KOUSA_1_P
                             .Retu = 6
                             .Dan = 2
                             .CellStyleNm = C_STYLENAME_KOUSA
                             .ValueAsNewRow = 0
 
-                        Case SpreadFieldId.KousaShaFuKyoriSoko
+                        Case SpreadFieldId.KOUSA_1_N
                             .Retu = 7
                             .Dan = 2
                             .CellStyleNm = C_STYLENAME_KOUSA
                             .ValueAsNewRow = 0
 
-                        Case SpreadFieldId.SunpouInnerTuubaGaikei
+                        Case SpreadFieldId.SUNPOU_2
                             .Retu = 8
                             .Dan = 1
                             .ColSpan = 2
                             .CellStyleNm = C_STYLENAME_SUNPOU
                             .ValueAsNewRow = 0
 
-                        Case SpreadFieldId.KousaInnerTuubaKyoriGaikei
+                        Case SpreadFieldId.KOUSA_2_P
                             .Retu = 8
                             .Dan = 2
                             .CellStyleNm = C_STYLENAME_KOUSA
                             .ValueAsNewRow = 0
 
-                        Case SpreadFieldId.Kousa_Inner_Tuuba_Kyori_Soko
+                        Case SpreadFieldId.KOUSA_2_N
                             .Retu = 9
                             .Dan = 2
                             .CellStyleNm = C_STYLENAME_KOUSA
                             .ValueAsNewRow = 0
 
-                        Case SpreadFieldId.SunpouRjChou
+                        Case SpreadFieldId.SUNPOU_3
                             .Retu = 10
                             .Dan = 1
                             .ColSpan = 2
                             .CellStyleNm = C_STYLENAME_SUNPOU
                             .ValueAsNewRow = 0
 
-                        Case SpreadFieldId.KousaRjPoint
+                        Case SpreadFieldId.KOUSA_3_P
                             .Retu = 10
                             .Dan = 2
                             .CellStyleNm = C_STYLENAME_KOUSA
                             .ValueAsNewRow = 0
 
-                        Case SpreadFieldId.Kousa_Rj_check_kyou
+                        Case SpreadFieldId.KOUSA_3_N
                             .Retu = 11
                             .Dan = 2
                             .CellStyleNm = C_STYLENAME_KOUSA
                             .ValueAsNewRow = 0
 
-                        Case SpreadFieldId.TuuchouChou
+                        Case SpreadFieldId.SUNPOU_4
                             .Retu = 12
                             .Dan = 1
                             .ColSpan = 2
                             .CellStyleNm = C_STYLENAME_SUNPOU
                             .ValueAsNewRow = 0
 
-                        Case SpreadFieldId.KousaTuuchouPoint
+                        Case SpreadFieldId.KOUSA_4_P
                             .Retu = 12
                             .Dan = 2
                             .CellStyleNm = C_STYLENAME_KOUSA
                             .ValueAsNewRow = 0
 
-                        Case SpreadFieldId.Kousa_Tuuchou_check_kyou
+                        Case SpreadFieldId.KOUSA_4_N
                             .Retu = 13
                             .Dan = 2
                             .CellStyleNm = C_STYLENAME_KOUSA
@@ -659,8 +659,8 @@ EXITPROC:
                             ' box fields use False and text fields use "".
                             .ValueAsNewRow = 0@
 
-                            '// 本数
-                        Case SpreadFieldId.SUR
+                            '// 員数
+                        Case SpreadFieldId.INSU
                             .Retu = 14
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_SUR
@@ -673,82 +673,82 @@ EXITPROC:
                             .CellStyleNm = C_STYLENAME_JUR
 
 
-                        Case SpreadFieldId.CO_CD             '// 会社
+                        Case SpreadFieldId.G_TANKA_KBN             '// 原単価区分
                             .Retu = 15
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT_MID
                             .ValueAsNewRow = ""
 
-                        Case SpreadFieldId.CO_NM             '// 会社
+                        Case SpreadFieldId.TANKA_KBN             '// 単価区分
                             .Retu = 15
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT_MID
                             .ValueAsNewRow = ""
 
 
-                        Case SpreadFieldId.BUMON_NM             '// 担当部　（部/課）
+                        Case SpreadFieldId.SUR_TANI_NM             '// 数量単位
                             .Retu = 16
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case SpreadFieldId.KA_NM
+                        Case SpreadFieldId.CHOKUSO_FL
                             .Retu = 16
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_CHK
                             .ValueAsNewRow = False
+
+                        Case SpreadFieldId.GENTANKA
+                            .Retu = 17
+                            .Dan = 0
+                            .CellStyleNm = C_STYLENAME_TANKA
+                            .ValueAsNewRow = 0@
+
+                        Case SpreadFieldId.GENKA
+                            .Retu = 18
+                            .Dan = 0
+                            .CellStyleNm = C_STYLENAME_KIN
+                            .ValueAsNewRow = 0@
 
                         Case SpreadFieldId.TANKA
                             .Retu = 17
-                            .Dan = 0
-                            .CellStyleNm = C_STYLENAME_TANKA
-                            .ValueAsNewRow = 0@
-
-                        Case SpreadFieldId.KINGAKU
-                            .Retu = 18
-                            .Dan = 0
-                            .CellStyleNm = C_STYLENAME_KIN
-                            .ValueAsNewRow = 0@
-
-                        Case SpreadFieldId.ZEI_RITU
-                            .Retu = 17
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TANKA
                             .ValueAsNewRow = 0@
 
-                        Case SpreadFieldId.ZEI_KIN
+                        Case SpreadFieldId.KIN
                             .Retu = 18
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_KIN
                             .ValueAsNewRow = 0@
 
 
-                        Case SpreadFieldId.MISC_1
+                        Case SpreadFieldId.BIKOU
                             .Retu = 19
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case SpreadFieldId.MISC_2
+                        Case SpreadFieldId.SIRSK_RM
                             .Retu = 19
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case SpreadFieldId.MISC_3
+                        Case SpreadFieldId.CHECK_MK
                             .Retu = 20
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_CHK
                             .ValueAsNewRow = False
 
 
-                        Case SpreadFieldId.MISC_4
+                        Case SpreadFieldId.HIN_SYU_RM
                             .Retu = 20
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case SpreadFieldId.MEMO
+                        Case SpreadFieldId.KAZEI_RM
                             .Retu = 21
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT
@@ -806,7 +806,7 @@ EXITPROC:
 
                     ' The only hidden field accepted is SEGMENT_NO. Any other id at that position
                     ' ends setup with the same mismatch error.
-                    If i = SpreadFieldId.SEGMENT_NO Then
+                    If i = SpreadFieldId.Dummy Then
 
                         .CellStyleNm = C_STYLENAME_INTEGER
                         .ValueAsNewRow = 0
@@ -860,7 +860,7 @@ EXITPROC:
 
             ' The key list is empty, so SetShortcuts adds no extra keys for this screen.
             PI_KeysAdd.Clear()
-            Call ControlUtil.SetShortcuts(Me, GcShortcut1, PI_KeysAdd.ToArray(), False)
+            Call CtlDef.SetShortcuts(Me, GcShortcut1, PI_KeysAdd.ToArray(), False)
 
             SetShortcutsAll = 0
 
@@ -889,7 +889,7 @@ EXITPROC:
             PO_ErrMsg = ""
 
             '運用がロット利用しない場合はロットに関するフィールド定義を無効にする
-            If AppGlobals.gunyLOT_YOUHI <> FormDefinitions.genmLotYouhi.Need Then
+            If FK01.gunyLOT_YOUHI <> FKDef.genmLotYouhi.Need Then
 
                 With m_SpdInfo.Fld(SpreadFieldId.LOT_NO)                                '\\\ロットNo
                     .IsYuko = False
@@ -898,7 +898,7 @@ EXITPROC:
                     spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""
                 End With
 
-                With m_SpdInfo.Fld(SpreadFieldId.SEIHIN_DATE)                           '\\\製品日付
+                With m_SpdInfo.Fld(SpreadFieldId.LOT_RENBAN)                            '\\\LOT連番
                     .IsYuko = False
                     .IsDisp = False
                     .IsSkip = True

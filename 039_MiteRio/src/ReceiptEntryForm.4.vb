@@ -5,7 +5,7 @@ Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.Model
 
 Partial Public Class ReceiptEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '----------------------------------------------------------------------
     ' 機能      : 各種機能の利用設定に応じた画面項目の表示・非表示を行う
@@ -25,11 +25,11 @@ Partial Public Class ReceiptEntryForm
 
             '企画名
             With m_SpdInfo.Fld(19)
-                spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = AppGlobals.gstrKIKAKU_TITLE
+                spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = FK01.gstrKIKAKU_TITLE
             End With
 
             '倉庫
-            If AppGlobals.gunyUSE_SOUKO <> FormDefinitions.genmKyokaKbn.Ari Then
+            If FK01.gunyUSE_SOUKO <> FKDef.genmKyokaKbn.Ari Then
                 With m_SpdInfo.Fld(20)
                     .IsYuko = False
                     .IsDisp = False
@@ -40,61 +40,61 @@ Partial Public Class ReceiptEntryForm
             End If
 
             '件名
-            If AppGlobals.gunyUSE_KENMEI <> FormDefinitions.genmKyokaKbn.Ari Then
+            If FK01.gunyUSE_KENMEI <> FKDef.genmKyokaKbn.Ari Then
                 lblKenmei_Title.Visible = False
                 lblKenmei.Enabled = False
                 lblKenmei.Visible = False
             End If
 
             '受注情報
-            lblJyuNo_Title.Visible = AppGlobals.gkinoURI_USE_JYUNO
-            lblJyuNo.Visible = AppGlobals.gkinoURI_USE_JYUNO
+            lblJyuNo_Title.Visible = FK01.gkinoURI_USE_JYUNO
+            lblJyuNo.Visible = FK01.gkinoURI_USE_JYUNO
 
-            lblGotantou_Title.Visible = AppGlobals.gkinoURI_USE_GOTANTOU
-            lblGotantou.Enabled = AppGlobals.gkinoURI_USE_GOTANTOU
-            lblGotantou.Visible = AppGlobals.gkinoURI_USE_GOTANTOU
-            lblGotantou_Sama.Visible = AppGlobals.gkinoURI_USE_GOTANTOU
+            lblGotantou_Title.Visible = FK01.gkinoURI_USE_GOTANTOU
+            lblGotantou.Enabled = FK01.gkinoURI_USE_GOTANTOU
+            lblGotantou.Visible = FK01.gkinoURI_USE_GOTANTOU
+            lblGotantou_Sama.Visible = FK01.gkinoURI_USE_GOTANTOU
 
-            lblNounyu_Title.Visible = AppGlobals.gkinoURI_USE_NOUNYUSAKI
-            lblNounyuCd.Enabled = AppGlobals.gkinoURI_USE_NOUNYUSAKI
-            lblNounyuCd.Visible = AppGlobals.gkinoURI_USE_NOUNYUSAKI
-            lblNounyuNm1.Enabled = AppGlobals.gkinoURI_USE_NOUNYUSAKI
-            lblNounyuNm1.Visible = AppGlobals.gkinoURI_USE_NOUNYUSAKI
-            lblNounyuNm2.Enabled = AppGlobals.gkinoURI_USE_NOUNYUSAKI
-            lblNounyuNm2.Visible = AppGlobals.gkinoURI_USE_NOUNYUSAKI
+            lblNounyu_Title.Visible = FK01.gkinoURI_USE_NOUNYUSAKI
+            lblNounyuCd.Enabled = FK01.gkinoURI_USE_NOUNYUSAKI
+            lblNounyuCd.Visible = FK01.gkinoURI_USE_NOUNYUSAKI
+            lblNounyuNm1.Enabled = FK01.gkinoURI_USE_NOUNYUSAKI
+            lblNounyuNm1.Visible = FK01.gkinoURI_USE_NOUNYUSAKI
+            lblNounyuNm2.Enabled = FK01.gkinoURI_USE_NOUNYUSAKI
+            lblNounyuNm2.Visible = FK01.gkinoURI_USE_NOUNYUSAKI
 
-            lblAdr_Title.Visible = AppGlobals.gkinoURI_USE_NOUNYUSAKIADR
-            lblPostNo.Enabled = AppGlobals.gkinoURI_USE_NOUNYUSAKIADR
-            lblPostNo.Visible = AppGlobals.gkinoURI_USE_NOUNYUSAKIADR
-            lblAdr1.Enabled = AppGlobals.gkinoURI_USE_NOUNYUSAKIADR
-            lblAdr1.Visible = AppGlobals.gkinoURI_USE_NOUNYUSAKIADR
-            lblAdr2.Enabled = AppGlobals.gkinoURI_USE_NOUNYUSAKIADR
-            lblAdr2.Visible = AppGlobals.gkinoURI_USE_NOUNYUSAKIADR
-            lblTelNo_Title.Visible = AppGlobals.gkinoURI_USE_NOUNYUSAKIADR
-            lblTelNo.Enabled = AppGlobals.gkinoURI_USE_NOUNYUSAKIADR
-            lblTelNo.Visible = AppGlobals.gkinoURI_USE_NOUNYUSAKIADR
+            lblAdr_Title.Visible = FK01.gkinoURI_USE_NOUNYUSAKIADR
+            lblPostNo.Enabled = FK01.gkinoURI_USE_NOUNYUSAKIADR
+            lblPostNo.Visible = FK01.gkinoURI_USE_NOUNYUSAKIADR
+            lblAdr1.Enabled = FK01.gkinoURI_USE_NOUNYUSAKIADR
+            lblAdr1.Visible = FK01.gkinoURI_USE_NOUNYUSAKIADR
+            lblAdr2.Enabled = FK01.gkinoURI_USE_NOUNYUSAKIADR
+            lblAdr2.Visible = FK01.gkinoURI_USE_NOUNYUSAKIADR
+            lblTelNo_Title.Visible = FK01.gkinoURI_USE_NOUNYUSAKIADR
+            lblTelNo.Enabled = FK01.gkinoURI_USE_NOUNYUSAKIADR
+            lblTelNo.Visible = FK01.gkinoURI_USE_NOUNYUSAKIADR
 
-            lblTiku_Title.Visible = AppGlobals.gkinoURI_USE_TIKU
-            lblTikuCd.Enabled = AppGlobals.gkinoURI_USE_TIKU
-            lblTikuCd.Visible = AppGlobals.gkinoURI_USE_TIKU
-            lblTikuNm.Visible = AppGlobals.gkinoURI_USE_TIKU
+            lblTiku_Title.Visible = FK01.gkinoURI_USE_TIKU
+            lblTikuCd.Enabled = FK01.gkinoURI_USE_TIKU
+            lblTikuCd.Visible = FK01.gkinoURI_USE_TIKU
+            lblTikuNm.Visible = FK01.gkinoURI_USE_TIKU
 
-            lblTokskTno_Title.Visible = AppGlobals.gkinoURI_USE_TOKSKTNO
-            lblTokskTno.Enabled = AppGlobals.gkinoURI_USE_TOKSKTNO
-            lblTokskTno.Visible = AppGlobals.gkinoURI_USE_TOKSKTNO
+            lblTokskTno_Title.Visible = FK01.gkinoURI_USE_TOKSKTNO
+            lblTokskTno.Enabled = FK01.gkinoURI_USE_TOKSKTNO
+            lblTokskTno.Visible = FK01.gkinoURI_USE_TOKSKTNO
 
-            lblTekiyou_Title.Visible = AppGlobals.gkinoURI_USE_TEKIYOU
-            lblTekiCd.Enabled = AppGlobals.gkinoURI_USE_TEKIYOU
-            lblTekiCd.Visible = AppGlobals.gkinoURI_USE_TEKIYOU
-            lblTekiNm1.Enabled = AppGlobals.gkinoURI_USE_TEKIYOU
-            lblTekiNm1.Visible = AppGlobals.gkinoURI_USE_TEKIYOU
-            lblTekiNm2.Enabled = AppGlobals.gkinoURI_USE_TEKIYOU
-            lblTekiNm2.Visible = AppGlobals.gkinoURI_USE_TEKIYOU
-            btnMemo.Enabled = AppGlobals.gkinoURI_USE_MEMO
-            btnMemo.Visible = AppGlobals.gkinoURI_USE_MEMO
+            lblTekiyou_Title.Visible = FK01.gkinoURI_USE_TEKIYOU
+            lblTekiCd.Enabled = FK01.gkinoURI_USE_TEKIYOU
+            lblTekiCd.Visible = FK01.gkinoURI_USE_TEKIYOU
+            lblTekiNm1.Enabled = FK01.gkinoURI_USE_TEKIYOU
+            lblTekiNm1.Visible = FK01.gkinoURI_USE_TEKIYOU
+            lblTekiNm2.Enabled = FK01.gkinoURI_USE_TEKIYOU
+            lblTekiNm2.Visible = FK01.gkinoURI_USE_TEKIYOU
+            btnMemo.Enabled = FK01.gkinoURI_USE_MEMO
+            btnMemo.Visible = FK01.gkinoURI_USE_MEMO
 
             '受注明細情報
-            If AppGlobals.gkinoURI_USE_JYUNOMEISAI = False Then
+            If FK01.gkinoURI_USE_JYUNOMEISAI = False Then
                 With m_SpdInfo.Fld(1)
                     .IsYuko = False
                     .IsDisp = False
@@ -111,10 +111,10 @@ Partial Public Class ReceiptEntryForm
             End If
 
             '粗利額、粗利率は、設定に応じて表示する（OPTION的な項目）
-            lblArariGak_Title.Visible = AppGlobals.gkinoURI_DISP_ARARI
-            lblArariGak.Visible = AppGlobals.gkinoURI_DISP_ARARI
-            lblArariRitu_Title.Visible = AppGlobals.gkinoURI_DISP_ARARI
-            lblArariRitu.Visible = AppGlobals.gkinoURI_DISP_ARARI
+            lblArariGak_Title.Visible = FK01.gkinoURI_DISP_ARARI
+            lblArariGak.Visible = FK01.gkinoURI_DISP_ARARI
+            lblArariRitu_Title.Visible = FK01.gkinoURI_DISP_ARARI
+            lblArariRitu.Visible = FK01.gkinoURI_DISP_ARARI
 
             rtn = 0
 
@@ -393,10 +393,10 @@ Partial Public Class ReceiptEntryForm
                         With m_SpdInfo.Fld(32)
                             spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = "売上金額"
                         End With
-                        lblArariGak_Title.Visible = AppGlobals.gkinoURI_DISP_ARARI
-                        lblArariGak.Visible = AppGlobals.gkinoURI_DISP_ARARI
-                        lblArariRitu_Title.Visible = AppGlobals.gkinoURI_DISP_ARARI
-                        lblArariRitu.Visible = AppGlobals.gkinoURI_DISP_ARARI
+                        lblArariGak_Title.Visible = FK01.gkinoURI_DISP_ARARI
+                        lblArariGak.Visible = FK01.gkinoURI_DISP_ARARI
+                        lblArariRitu_Title.Visible = FK01.gkinoURI_DISP_ARARI
+                        lblArariRitu.Visible = FK01.gkinoURI_DISP_ARARI
                         lblInpKinSum_Title.Visible = True
                         lblInpKinSum.Visible = True
                     End If
@@ -442,10 +442,10 @@ Partial Public Class ReceiptEntryForm
                         With m_SpdInfo.Fld(32)
                             spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = "売上金額"
                         End With
-                        lblArariGak_Title.Visible = AppGlobals.gkinoURI_DISP_ARARI
-                        lblArariGak.Visible = AppGlobals.gkinoURI_DISP_ARARI
-                        lblArariRitu_Title.Visible = AppGlobals.gkinoURI_DISP_ARARI
-                        lblArariRitu.Visible = AppGlobals.gkinoURI_DISP_ARARI
+                        lblArariGak_Title.Visible = FK01.gkinoURI_DISP_ARARI
+                        lblArariGak.Visible = FK01.gkinoURI_DISP_ARARI
+                        lblArariRitu_Title.Visible = FK01.gkinoURI_DISP_ARARI
+                        lblArariRitu.Visible = FK01.gkinoURI_DISP_ARARI
                         lblInpKinSum_Title.Visible = True
                         lblInpKinSum.Visible = True
                     End If
@@ -641,7 +641,7 @@ Partial Public Class ReceiptEntryForm
             ' The log is written before validation, so rejected slip numbers are logged too. The
             ' customer code is whatever the label held at this point, which is before it is filled
             ' from m_Rireki below.
-            AppGlobals.FK01_WriteOpeLog("表示", "売上No: " & txtDenNo.Text & _
+            FK01.FK01_WriteOpeLog("表示", "売上No: " & txtDenNo.Text & _
                                          ",  得意先コード: " & lblTokskCd.Text)
 
             '各種変数のクリア

@@ -6,7 +6,7 @@ Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
 
 Partial Public Class ReceiptEntryForm
-    Inherits MiteRio.CommonFormBase
+    Inherits MiteRio.FRM_COM01_001
 
 #Region "データメンバ"
 
@@ -55,7 +55,7 @@ Partial Public Class ReceiptEntryForm
                 Me.chkKeijoFl.Checked = (.KEIJO_FL <> 0)            ' 計上フラグ
 
                 '伝票日付には時間が入らないので時間をカットする
-                If Me.m_Toksk.SIME_TYPE = FormDefinitions.genmSimeType.Syu Then
+                If Me.m_Toksk.SIME_TYPE = FKDef.genmSimeType.Syu Then
                     ' Weekly-closing customers get the weekday appended. The date part uses the
                     ' invariant format, while "(ddd)" follows the current culture.
                     Dim dtmTmpDate As DateTime = Com06.Com06_ToDate(.DEN_YMD, Com06.DATESTR_TYPE.YMD)
@@ -68,7 +68,7 @@ Partial Public Class ReceiptEntryForm
                 End If
 
 
-                If Me.m_Toksk.SIME_TYPE = FormDefinitions.genmSimeType.Syu Then
+                If Me.m_Toksk.SIME_TYPE = FKDef.genmSimeType.Syu Then
                     ' SIME_YMD goes through Com06_99toDD before it is formatted, in both branches.
                     Dim dtmTmpDate As DateTime = Com06.Com06_ToDate(Com06.Com06_99toDD(.SIME_YMD), Com06.DATESTR_TYPE.YMD)
                     Me.lblSimeYmd.Text = dtmTmpDate.ToString("yyyy/MM/dd", System.Globalization.DateTimeFormatInfo.InvariantInfo) _
@@ -103,7 +103,7 @@ Partial Public Class ReceiptEntryForm
                 ' Any value other than Cash checks the credit radio button.
                 Select Case .GENKAKE_FL                                 ' 現金/掛
 
-                    Case FormDefinitions.genmGenKakeFl.Cash
+                    Case FKDef.genmGenKakeFl.Cash
                         Me.radGenkakeFl_Cash.Checked = True
 
                     Case Else
@@ -117,10 +117,10 @@ Partial Public Class ReceiptEntryForm
                 ' A memo of only whitespace counts as no memo.
                 If (.MEMO.Trim = "") Then                                   ' メモ
                     Me.btnMemo.Text = "メモ 無"
-                    Me.btnMemo.BackColor = ControlUtil.btnColorMemoOff
+                    Me.btnMemo.BackColor = CtlDef.btnColorMemoOff
                 Else
                     Me.btnMemo.Text = "メモ 有"
-                    Me.btnMemo.BackColor = ControlUtil.btnColorMemoOn
+                    Me.btnMemo.BackColor = CtlDef.btnColorMemoOn
                 End If
                 ' CR and LF are each replaced by a space, so a CRLF pair shows as two spaces.
                 Me.lblMemo.Text = .MEMO.Trim.Replace(vbCr, " ").Replace(vbLf, " ")          'CR/LF/を" "に変換して改行を除去
@@ -131,7 +131,7 @@ Partial Public Class ReceiptEntryForm
 
             With Me.m_Rireki(0)
 
-                If AppGlobals.gkinoURI_USE_JYUNOMEISAI Then
+                If FK01.gkinoURI_USE_JYUNOMEISAI Then
                     With Me.m_SpdInfo.Fld(1)
                         ' Column visibility is touched only when the option is on. Field 1's
                         ' column shows only for slips with a non-zero JDATA_NO.
@@ -148,7 +148,7 @@ Partial Public Class ReceiptEntryForm
             With Me.m_Rireki(0)
 
                 ' The notice shows only when the displayed entry is flagged as a deletion.
-                If .LOG_FL = FormDefinitions.genmLogKbn.Delete Then       ' 履歴行フラグ
+                If .LOG_FL = FKDef.genmLogKbn.Delete Then       ' 履歴行フラグ
                     Me.lblNotice.Visible = True
                 Else
                     Me.lblNotice.Visible = False
@@ -162,14 +162,14 @@ Partial Public Class ReceiptEntryForm
                 ' Outer-tax kinds show the tax as an outer-tax total and inner tax as an inner-tax
                 ' total. All other kinds hide both the title and the amount.
                 Select Case .TAX_PROC_FL
-                    Case FormDefinitions.genmTaxProcFl.DenSoto, _
-                         FormDefinitions.genmTaxProcFl.DenMeisaiSoto
+                    Case FKDef.genmTaxProcFl.DenSoto, _
+                         FKDef.genmTaxProcFl.DenMeisaiSoto
 
                         Me.lblZeiSum_Title.Text = "外税計"
                         Me.lblZeiSum_Title.Visible = True
                         Me.lblZeiSum.Visible = True
 
-                    Case FormDefinitions.genmTaxProcFl.DenUti
+                    Case FKDef.genmTaxProcFl.DenUti
                         Me.lblZeiSum_Title.Text = "内税計"
                         Me.lblZeiSum_Title.Visible = True
                         Me.lblZeiSum.Visible = True
@@ -536,7 +536,7 @@ EndPoint:
             PO_ErrMsg = ""
             ' Single quotes are doubled so the company code stays inside the SQL literal.
             ' PI_DataNo is an Integer and is concatenated without quoting.
-            Dim sKaiCd As String = Replace(AppGlobals.gstrKaiCd, "'", "''")
+            Dim sKaiCd As String = Replace(FK01.gstrKaiCd, "'", "''")
 
             '売上データヘッダ履歴読み込み
             sbSQL.Length = 0
@@ -581,7 +581,7 @@ EndPoint:
             sbSQL.AppendLine(" UHL.MNT_YMD ")
 
             dsLst = New DataSet()
-            comRtn = AppGlobals.gcnnMain.ExecuteAdapter(sbSQL.ToString, dsLst, "")
+            comRtn = FK01.gcnnMain.ExecuteAdapter(sbSQL.ToString, dsLst, "")
             If (comRtn <> 0) Then
                 If (comRtn = Com01Def.Com01Err.Inv) Then
                     nRtn = 15
@@ -651,7 +651,7 @@ EndPoint:
 
         Try
             PO_ErrMsg = ""
-            Dim sKaiCd As String = Replace(AppGlobals.gstrKaiCd, "'", "''")
+            Dim sKaiCd As String = Replace(FK01.gstrKaiCd, "'", "''")
 
             '売上データボディ履歴読み込み
             sbSQL.Length = 0
@@ -704,7 +704,7 @@ EndPoint:
             sbSQL.AppendLine(" UBL.LINE_NO ")
 
             dsLst = New DataSet()
-            comRtn = AppGlobals.gcnnMain.ExecuteAdapter(sbSQL.ToString, dsLst, "")
+            comRtn = FK01.gcnnMain.ExecuteAdapter(sbSQL.ToString, dsLst, "")
             If (comRtn <> 0) Then
                 If (comRtn = Com01Def.Com01Err.Inv) Then
                     nRtn = 15
@@ -730,7 +730,7 @@ EndPoint:
 
                 Else
                     'データありの場合
-                    If CInt(dsLst.Tables(0).Rows(cnt)("LINE_NO")) >= AppGlobals.gunyTAX_LAST_LINE_NO Then
+                    If CInt(dsLst.Tables(0).Rows(cnt)("LINE_NO")) >= FK01.gunyTAX_LAST_LINE_NO Then
                         '一括の消費税は、行データに対して行なし
                         '値は合計値ならば、金額、税額、粗利は含まれない
                         P_OneHd.IKKATUZEI_Sum += CDec(dsLst.Tables(0).Rows(cnt)("IKKATUZEI"))
@@ -752,9 +752,9 @@ EndPoint:
             If (P_OneHd.DEN_NO <> 999999999) Then
                 '新規行処理
                 Select Case P_OneHd.TAX_PROC_FL
-                    Case FormDefinitions.genmTaxProcFl.DenSoto, _
-                         FormDefinitions.genmTaxProcFl.DenMeisaiSoto, _
-                         FormDefinitions.genmTaxProcFl.DenUti
+                    Case FKDef.genmTaxProcFl.DenSoto, _
+                         FKDef.genmTaxProcFl.DenMeisaiSoto, _
+                         FKDef.genmTaxProcFl.DenUti
                         ' Only these three kinds carry a slip-level tax figure. Every other kind
                         ' leaves ZEI_Denpyo at 0, which the screen then hides.
                         P_OneHd.ZEI_Denpyo = P_OneHd.ZEI_Sum        ' 伝票単位、明細外税・内税
@@ -777,8 +777,8 @@ EndPoint:
                 End If
 
                 Select Case P_OneHd.TAX_PROC_FL
-                    Case FormDefinitions.genmTaxProcFl.DenSoto, _
-                         FormDefinitions.genmTaxProcFl.DenMeisaiSoto
+                    Case FKDef.genmTaxProcFl.DenSoto, _
+                         FKDef.genmTaxProcFl.DenMeisaiSoto
 
                         ' Outer-tax slips add the slip tax to the total, so 10000 plus tax 1000
                         ' shows 11000. Every other kind shows KIN_Sum alone, and IKKATUZEI_Sum is

@@ -8,7 +8,7 @@ Imports System.Text
 
 
 Partial Public Class ReceiptEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '売上一覧表(履歴)ワークテーブル
 
@@ -53,23 +53,23 @@ Partial Public Class ReceiptEntryForm
             ' Single quotes in the company code are doubled before it is placed in the SQL text.
             ' Every master join is limited to the same company so that codes shared across
             ' companies do not match.
-            strSQL.AppendLine("   TI.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' ")
+            strSQL.AppendLine("   TI.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")
             strSQL.AppendLine(" LEFT JOIN M29_TANTO AS TN ON ")
             strSQL.AppendLine("   TN.TAN_CD = UH.TAN_CD AND ")
-            strSQL.AppendLine("   TN.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' ")
+            strSQL.AppendLine("   TN.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")
             strSQL.AppendLine(" LEFT JOIN M20_JIGYOUSYO AS JG ON ")
             strSQL.AppendLine("   JG.JIGYOU_CD = UH.JIGYOU_CD AND ")
-            strSQL.AppendLine("   JG.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' ")
+            strSQL.AppendLine("   JG.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")
             strSQL.AppendLine(" LEFT JOIN M29_TANTO AS TN2 ON ")
             strSQL.AppendLine("   TN2.TAN_CD = UH.INPMAN AND ")
-            strSQL.AppendLine("   TN2.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' ")
+            strSQL.AppendLine("   TN2.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")
             strSQL.AppendLine("WHERE ")
             ' The data number is an Integer, so it is placed into the SQL text unquoted.
             strSQL.AppendLine(" UH.DATA_NO = " & PI_DataNo & " AND ")
-            strSQL.AppendLine(" UH.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' ")
+            strSQL.AppendLine(" UH.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")
 
             dsTbl = New DataSet
-            iRcd = AppGlobals.gcnnMain.ExecuteAdapter(strSQL.ToString(), dsTbl, "")
+            iRcd = FK01.gcnnMain.ExecuteAdapter(strSQL.ToString(), dsTbl, "")
             If iRcd <> 0 Then
                 ' A missing record returns 15 with no message, unlike other read errors, which
                 ' leave -255 and set a message.
@@ -150,19 +150,19 @@ Partial Public Class ReceiptEntryForm
             strSQL.AppendLine(" LEFT JOIN D07_JYU_BD AS JB ON ")
             strSQL.AppendLine("   JB.JDATA_NO = UB.JDATA_NO AND ")
             strSQL.AppendLine("   JB.JMEI_SEQ = UB.JMEI_SEQ AND ")
-            strSQL.AppendLine("   JB.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' ")
+            strSQL.AppendLine("   JB.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")
             strSQL.AppendLine(" LEFT JOIN C06_DENKU AS DK ON ")
             strSQL.AppendLine("   DK.DENKU_CD = UB.DENKU_CD AND ")
-            strSQL.AppendLine("   DK.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' ")
+            strSQL.AppendLine("   DK.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")
             strSQL.AppendLine(" LEFT JOIN M50_SOUKO AS SK ON ")
             strSQL.AppendLine("   SK.SOUKO_CD = UB.SOUKO_CD AND ")
-            strSQL.AppendLine("   SK.KAISYA_CD  = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' ")
+            strSQL.AppendLine("   SK.KAISYA_CD  = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")
             strSQL.AppendLine(" LEFT JOIN M62_HIN_SYU AS HS ON ")
             strSQL.AppendLine("   HS.HIN_SYU_CD = UB.HIN_SYU_CD AND ")
-            strSQL.AppendLine("   HS.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' ")
+            strSQL.AppendLine("   HS.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")
             strSQL.AppendLine(" LEFT JOIN M42_SIRSK AS SR ON ")
             strSQL.AppendLine("   SR.SIRSK_CD = UB.SIRSK_CD AND ")
-            strSQL.AppendLine("   SR.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' ")
+            strSQL.AppendLine("   SR.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")
             strSQL.AppendLine(" LEFT JOIN M01_KAZEI_HD AS KA ON ")
             ' The tax master join has no company condition.
             strSQL.AppendLine("  (UB.KAZEI_CD = KA.KAZEI) ")
@@ -175,7 +175,7 @@ Partial Public Class ReceiptEntryForm
             strSQL.AppendLine(" UB.LINE_NO ")
 
             dsTbl = New DataSet
-            iRcd = AppGlobals.gcnnMain.ExecuteAdapter(strSQL.ToString(), dsTbl, "")
+            iRcd = FK01.gcnnMain.ExecuteAdapter(strSQL.ToString(), dsTbl, "")
             If iRcd <> 0 Then
                 ' A missing record returns 15 with no message, unlike other read errors, which
                 ' leave -255 and set a message.
@@ -200,7 +200,7 @@ Partial Public Class ReceiptEntryForm
                     P_OneHd.Details.Add(OneBd)
 
 
-                ElseIf CInt(dsTbl.Tables(0).Rows(i).Item("LINE_NO")) >= AppGlobals.gunyTAX_LAST_LINE_NO Then    '行終り行の加算
+                ElseIf CInt(dsTbl.Tables(0).Rows(i).Item("LINE_NO")) >= FK01.gunyTAX_LAST_LINE_NO Then    '行終り行の加算
 
                     ' The value is taken straight from the row, without SetToStructBd, because
                     ' this line is not kept as a detail.
@@ -231,7 +231,7 @@ Partial Public Class ReceiptEntryForm
                 Select Case P_OneHd.TAX_PROC_FL
                     ' Slip tax is carried only for these three tax modes. Every other mode shows
                     ' no slip tax, even when the lines carry tax.
-                    Case FormDefinitions.genmTaxProcFl.DenSoto, FormDefinitions.genmTaxProcFl.DenUti, FormDefinitions.genmTaxProcFl.DenMeisaiSoto
+                    Case FKDef.genmTaxProcFl.DenSoto, FKDef.genmTaxProcFl.DenUti, FKDef.genmTaxProcFl.DenMeisaiSoto
                         P_OneHd.ZEI_Denpyo = P_OneHd.ZEI_Sum                '(伝票単位計算)消費税額
                     Case Else
                         P_OneHd.ZEI_Denpyo = 0                              'なし
@@ -251,7 +251,7 @@ Partial Public Class ReceiptEntryForm
                 ' slip tax but totals the amount alone. For example, 10000 with tax 1000 gives
                 ' 11000 in the first two modes and 10000 otherwise.
                 Select Case P_OneHd.TAX_PROC_FL
-                    Case FormDefinitions.genmTaxProcFl.DenSoto, FormDefinitions.genmTaxProcFl.DenMeisaiSoto
+                    Case FKDef.genmTaxProcFl.DenSoto, FKDef.genmTaxProcFl.DenMeisaiSoto
                         P_OneHd.GokeiKin = P_OneHd.KIN_Sum + P_OneHd.ZEI_Denpyo  '合計金額
                     Case Else
                         P_OneHd.GokeiKin = P_OneHd.KIN_Sum                       '合計金額

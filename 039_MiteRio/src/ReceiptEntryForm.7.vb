@@ -9,7 +9,7 @@ Imports FarPoint.Win.Spread.CellType
 Imports FarPoint.Win.Spread.Model
 
 Partial Public Class ReceiptEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     Private Function CompareDataList(ByRef PI_OneHd1 As SlipHeader,
                                      ByRef PI_OneHd2 As SlipHeader,
@@ -239,7 +239,7 @@ Partial Public Class ReceiptEntryForm
                     .Title = "件名"
                     .HAlign = CellHorizontalAlignment.Left
                     .Width = 200
-                    .Visible = (gunyUSE_KENMEI <> genmUseKbn.NotUse)
+                    .Visible = (gunyUSE_KENMEI <> genmKyokaKbn.Nasi)
                 End With
                 With .Col_7
                     .Title = "得意先略名"
@@ -293,7 +293,7 @@ Partial Public Class ReceiptEntryForm
 
             ' A nonzero result from ShowSansyo returns -255 without a message. PO_SelIdx was reset
             ' to 0 before the dialog opened.
-            If ShowSansyo(Me, "伝票No", typColStyles, lstData, PO_SelIdx, False) <> 0 Then Exit Try
+            If FK05.ShowSansyo(Me, "伝票No", typColStyles, lstData, PO_SelIdx, False) <> 0 Then Exit Try
 
             ShowSansyoForDenNo = 0
 
@@ -427,7 +427,7 @@ Partial Public Class ReceiptEntryForm
                 Me.lblMemo.Text = .MEMO.Trim.Replace(vbCr, " ").Replace(vbLf, " ")
 
                 '販発取込フラグ
-                Me.lblImportFl.Visible = (.IMPORT_FL <> genmImportFl.NoImport)
+                Me.lblImportFl.Visible = (.IMPORT_FL <> 0)
             End With
             typOneHd = Nothing
 
@@ -496,7 +496,7 @@ Partial Public Class ReceiptEntryForm
                     Case genmLogKbn.Delete
                         .Text = "削除前"
                         .ForeColor = Color.Red
-                    Case genmLogKbn.CurrentData
+                    Case genmLogKbn.Current
                         .Text = "現在"
                         .ForeColor = Color.Black
                     Case Else

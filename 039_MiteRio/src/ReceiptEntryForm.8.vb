@@ -1,11 +1,14 @@
 Imports System.Data.SqlClient
 Imports GrapeCity.Win.Editors
 Partial Public Class ReceiptEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '****************************************************************************
     '* メンバー定数定義
     '****************************************************************************
+    Private Const ZZ_SUCCESS As Integer = 0             '正常終了
+    Private Const ZZ_INT_ZERO As Integer = 0            '整数のゼロ
+    Private Const ZZ_CRLF As String = vbCrLf            '改行
 
     Private Structure typBgKickInfo
         Dim TaskType As bgKickType
@@ -50,7 +53,7 @@ Partial Public Class ReceiptEntryForm
     End Enum
 
     Private Structure DetailRow
-        Dim CUT_KBN As FormDefinitions.genmCutTnkKbn
+        Dim CUT_KBN As FKDef.genmCutTnkKbn
         Dim JYU_NO As String
         Dim JLINE_NO As Integer
         Dim LINE_NO As Integer
@@ -213,7 +216,7 @@ Partial Public Class ReceiptEntryForm
                     SpdComm.SetCellValue_String(spd1_Main, nBaseRow + .Fld(SpreadFieldId.KIKAKU).Dan, .Fld(SpreadFieldId.KIKAKU).Retu, PI_Bd(ii).KIKAKU, False)
                     ' The warehouse cell is written only when warehouse use is enabled. Otherwise
                     ' this call leaves the cell as it was.
-                    If AppGlobals.gunyUSE_SOUKO = FormDefinitions.genmKyokaKbn.Ari Then
+                    If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                         SpdComm.SetCellValue_String(spd1_Main, nBaseRow + .Fld(SpreadFieldId.SOUKO_RM).Dan, .Fld(SpreadFieldId.SOUKO_RM).Retu, PI_Bd(ii).SOUKO_RM, False)
                     End If
                     SpdComm.SetCellValue_Decimal(spd1_Main, nBaseRow + .Fld(SpreadFieldId.INSU).Dan, .Fld(SpreadFieldId.INSU).Retu, PI_Bd(ii).INSU, False)

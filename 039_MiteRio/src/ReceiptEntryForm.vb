@@ -3,7 +3,7 @@ Option Explicit On
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class ReceiptEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     'Windows フォーム デザイナーで必要です。
     Private components As System.ComponentModel.IContainer

@@ -137,8 +137,8 @@ Module MDL_DL61_001
             strSql.AppendLine(" H.YOTEI_YMD, ")
             strSql.AppendLine(" H.START_YMD, ")
             strSql.AppendLine(" H.END_YMD, ")
-            ' Any state other than 0 or 2 is shown as finished.
-            strSql.AppendLine(" CASE PRD_STATE WHEN " & 0 & " THEN '未着手' WHEN " & 2 & " THEN '生産中' ELSE '完成' END AS PRD_STATE, ")
+            ' Any state other than 0 or 1 is shown as finished.
+            strSql.AppendLine(" CASE PRD_STATE WHEN " & 0 & " THEN '未着手' WHEN " & 1 & " THEN '生産中' ELSE '完成' END AS PRD_STATE, ")
             strSql.AppendLine(" H.KANSEIHIN_CD, ")
             strSql.AppendLine(" IsNull(HN.HIN_NM, '') AS KANSEIHIN_NM, ")
             strSql.AppendLine(" IsNull(JH.JYU_NO, '') AS JYU_NO, ")

@@ -113,6 +113,11 @@ Public Class ProductionPrintSettingsForm
             Call txtStartYmdFr_Validated(Nothing, Nothing)         '開始日
             Call txtEndYmdFr_Validated(Nothing, Nothing)           '完成日
 
+            'エラーチェック
+            If ErrCheck(Err_Msg) < 0 Then
+                Exit Sub
+            End If
+
             ' Logged before SetJoken, so the entry is written even when copying the conditions
             ' fails.
             FK01_WriteOpeLog("設定", "詳細設定の保存")
@@ -213,9 +218,9 @@ Public Class ProductionPrintSettingsForm
                 End If
             End If
 
-            If Trim(txtStartYmdFr.Text) <> "" And Trim(txtYoteiYmdTo.Text) <> "" Then
-                If txtStartYmdFr.Text > txtYoteiYmdTo.Text Then
-                    Me.ActiveControl = txtYoteiYmdTo
+            If Trim(txtStartYmdFr.Text) <> "" And Trim(txtStartYmdTo.Text) <> "" Then
+                If txtStartYmdFr.Text > txtStartYmdTo.Text Then
+                    Me.ActiveControl = txtStartYmdTo
                     MessageBox.Show("開始日の範囲指定が不正です", _
                                 "生産指示書", _
                                 MessageBoxButtons.OK, _
@@ -224,9 +229,9 @@ Public Class ProductionPrintSettingsForm
                 End If
             End If
 
-            If Trim(txtEndYmdFr.Text) <> "" And Trim(txtYoteiYmdTo.Text) <> "" Then
-                If txtEndYmdFr.Text > txtYoteiYmdTo.Text Then
-                    Me.ActiveControl = txtYoteiYmdTo
+            If Trim(txtEndYmdFr.Text) <> "" And Trim(txtEndYmdTo.Text) <> "" Then
+                If txtEndYmdFr.Text > txtEndYmdTo.Text Then
+                    Me.ActiveControl = txtEndYmdTo
                     MessageBox.Show("完成日の範囲指定が不正です", _
                                 "生産指示書", _
                                 MessageBoxButtons.OK, _

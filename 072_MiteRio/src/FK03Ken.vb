@@ -292,6 +292,8 @@ Public Module FK03Ken
             End If
 
             m_SansyoForm.ShowDialog(PI_OwnerForm)
+            'Mono: 隠して閉じたダイアログの後も呼び出し元の画面を使えるようにする
+            PI_OwnerForm.Enabled = True
 
             If m_SansyoInfo.IsSelected Then
                 '検収が選択された場合

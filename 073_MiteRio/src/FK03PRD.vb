@@ -181,6 +181,8 @@ Public Module FK03PRD
             End If
 
             m_SansyoForm.ShowDialog(PI_OwnerForm)
+            'Mono: 隠して閉じたダイアログの後も呼び出し元の画面を使えるようにする
+            PI_OwnerForm.Enabled = True
             If m_SansyoInfo.IsSelected = True Then
                 ' The caller's variable now refers to the list in m_SansyoInfo, not a copy. The
                 ' next call's Initialize gives m_SansyoInfo a new list, so this one is left as it

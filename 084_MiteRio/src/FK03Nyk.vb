@@ -173,6 +173,8 @@ Public Module FK03Nyk
             End If
 
             Call m_SansyoForm.ShowDialog(PI_OwnerForm)
+            'Mono: 隠して閉じたダイアログの後も呼び出し元の画面を使えるようにする
+            PI_OwnerForm.Enabled = True
 
             If m_SansyoInfo.IsSelected Then
                 ' The caller receives the SelLst instance itself, not a copy. The next call gives

@@ -11,7 +11,7 @@ Public Module Com01Def
         ''' <summary>正常終了</summary>
         Ok = 0
         ''' <summary>該当データなし</summary>
-        Inv = 1
+        Inv = 15
         ''' <summary>異常終了</summary>
         Err = -1
         ''' <summary>ロックエラー(他端末で使用中、タイムアウト)</summary>

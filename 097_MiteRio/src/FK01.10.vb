@@ -289,4 +289,18 @@ Partial Public Module FK01
         Return "file:///" & strPath.Replace("\", "/").TrimStart("/"c) & "?ver=" & Uri.EscapeDataString(Trim(PI_VerNo)) & "&user=" & Uri.EscapeDataString(Trim(PI_UserId))
     End Function
 
+    '加工指示のリマークス見出し(運用設定 KAKOU_REMARKS_1_TITLE～KAKOU_REMARKS_12_TITLE)
+    Public gstrKAKOU_REMARKS_1_TITLE As String = ""
+    Public gstrKAKOU_REMARKS_2_TITLE As String = ""
+    Public gstrKAKOU_REMARKS_3_TITLE As String = ""
+    Public gstrKAKOU_REMARKS_4_TITLE As String = ""
+    Public gstrKAKOU_REMARKS_5_TITLE As String = ""
+    Public gstrKAKOU_REMARKS_6_TITLE As String = ""
+    Public gstrKAKOU_REMARKS_7_TITLE As String = ""
+    Public gstrKAKOU_REMARKS_8_TITLE As String = ""
+    Public gstrKAKOU_REMARKS_9_TITLE As String = ""
+    Public gstrKAKOU_REMARKS_10_TITLE As String = ""
+    Public gstrKAKOU_REMARKS_11_TITLE As String = ""
+    Public gstrKAKOU_REMARKS_12_TITLE As String = ""
+
 End Module

@@ -177,6 +177,18 @@ Partial Public Module FK01
 
 
             gstrKIKAKU_TITLE = "規格・型番"
+            gstrKAKOU_REMARKS_1_TITLE = ""
+            gstrKAKOU_REMARKS_2_TITLE = ""
+            gstrKAKOU_REMARKS_3_TITLE = ""
+            gstrKAKOU_REMARKS_4_TITLE = ""
+            gstrKAKOU_REMARKS_5_TITLE = ""
+            gstrKAKOU_REMARKS_6_TITLE = ""
+            gstrKAKOU_REMARKS_7_TITLE = ""
+            gstrKAKOU_REMARKS_8_TITLE = ""
+            gstrKAKOU_REMARKS_9_TITLE = ""
+            gstrKAKOU_REMARKS_10_TITLE = ""
+            gstrKAKOU_REMARKS_11_TITLE = ""
+            gstrKAKOU_REMARKS_12_TITLE = ""
 
             ' Category labels start empty, and a missing key leaves the label empty.
             gstrTOKSK_KBN1 = ""
@@ -485,6 +497,30 @@ Partial Public Module FK01
 
                             Case "KIKAKU_TITLE"
                                 gstrKIKAKU_TITLE = strUnyoVal
+                            Case "KAKOU_REMARKS_1_TITLE"
+                                gstrKAKOU_REMARKS_1_TITLE = strUnyoVal
+                            Case "KAKOU_REMARKS_2_TITLE"
+                                gstrKAKOU_REMARKS_2_TITLE = strUnyoVal
+                            Case "KAKOU_REMARKS_3_TITLE"
+                                gstrKAKOU_REMARKS_3_TITLE = strUnyoVal
+                            Case "KAKOU_REMARKS_4_TITLE"
+                                gstrKAKOU_REMARKS_4_TITLE = strUnyoVal
+                            Case "KAKOU_REMARKS_5_TITLE"
+                                gstrKAKOU_REMARKS_5_TITLE = strUnyoVal
+                            Case "KAKOU_REMARKS_6_TITLE"
+                                gstrKAKOU_REMARKS_6_TITLE = strUnyoVal
+                            Case "KAKOU_REMARKS_7_TITLE"
+                                gstrKAKOU_REMARKS_7_TITLE = strUnyoVal
+                            Case "KAKOU_REMARKS_8_TITLE"
+                                gstrKAKOU_REMARKS_8_TITLE = strUnyoVal
+                            Case "KAKOU_REMARKS_9_TITLE"
+                                gstrKAKOU_REMARKS_9_TITLE = strUnyoVal
+                            Case "KAKOU_REMARKS_10_TITLE"
+                                gstrKAKOU_REMARKS_10_TITLE = strUnyoVal
+                            Case "KAKOU_REMARKS_11_TITLE"
+                                gstrKAKOU_REMARKS_11_TITLE = strUnyoVal
+                            Case "KAKOU_REMARKS_12_TITLE"
+                                gstrKAKOU_REMARKS_12_TITLE = strUnyoVal
 
                             Case "TOKSK_KBN1"
                                 gstrTOKSK_KBN1 = strUnyoVal

@@ -381,7 +381,7 @@ Partial Public Module FK01
     ''' <param name="PI_Bikou3">備考欄３</param>
     ''' <returns>処理結果</returns>
     ''' <remarks></remarks>
-    Public Function FK01_WriteUnyoInfo(ByRef PI_Pgid As String, ByRef PI_TanCd As String, ByRef PI_UnyoKey As String, ByRef PI_UnyoVal As String, ByRef PO_ErrMsg As String, Optional ByVal PI_HenkoOk As Boolean = True, Optional ByVal PI_HyojiOk As Boolean = True, Optional ByVal PI_Bikou1 As String = "", Optional ByVal PI_Bikou2 As String = "", Optional ByVal PI_Bikou3 As String = "") As Integer
+    Public Function FK01_WriteUnyoInfo(ByRef PI_Pgid As String, ByRef PI_TanCd As String, ByRef PI_UnyoKey As String, ByRef PI_UnyoVal As String, ByRef PO_ErrMsg As String, Optional ByVal PI_HenkoOk As Boolean = True, Optional ByVal PI_HyojiOk As Boolean = True, Optional ByVal PI_Bikou1 As String = "", Optional ByVal PI_Bikou2 As String = "", Optional ByVal PI_Bikou3 As String = "", Optional ByVal PI_KaisyaCd As String = "") As Integer
 
         Dim strSql As String
         Dim objDs As DataSet = Nothing
@@ -407,7 +407,7 @@ Partial Public Module FK01
             strSql = strSql & " UNYO_KEY = '" & FK01_SqlText(PI_UnyoKey) & "' AND "
             strSql = strSql & " TAN_CD = '" & FK01_SqlText(PI_TanCd) & "' AND "
             strSql = strSql & " PG_ID = '" & FK01_SqlText(PI_Pgid) & "' AND "
-            strSql = strSql & " KAISYA_CD = '" & FK01_SqlText(gstrKaiCd) & "' "
+            strSql = strSql & " KAISYA_CD = '" & FK01_SqlText(If(PI_KaisyaCd <> "", PI_KaisyaCd, gstrKaiCd)) & "' "
 
             objDs = New DataSet
             objRet = gcnnMain.ExecuteAdapter(strSql, objDs, "")
@@ -442,7 +442,7 @@ Partial Public Module FK01
                 strSql = strSql & " MNT_YMD, "
                 strSql = strSql & " INPMAN "
                 strSql = strSql & ") VALUES ( "
-                strSql = strSql & "'" & FK01_SqlText(gstrKaiCd) & "', "
+                strSql = strSql & "'" & FK01_SqlText(If(PI_KaisyaCd <> "", PI_KaisyaCd, gstrKaiCd)) & "', "
                 strSql = strSql & "'" & FK01_SqlText(PI_Pgid) & "', "
                 strSql = strSql & "'" & FK01_SqlText(PI_TanCd) & "', "
                 strSql = strSql & "'" & FK01_SqlText(PI_UnyoKey) & "', "
@@ -503,7 +503,7 @@ Partial Public Module FK01
                 strSql = strSql & " UNYO_KEY = '" & FK01_SqlText(PI_UnyoKey) & "' AND "
                 strSql = strSql & " TAN_CD = '" & FK01_SqlText(PI_TanCd) & "' AND "
                 strSql = strSql & " PG_ID = '" & FK01_SqlText(PI_Pgid) & "' AND "
-                strSql = strSql & " KAISYA_CD = '" & FK01_SqlText(gstrKaiCd) & "' "
+                strSql = strSql & " KAISYA_CD = '" & FK01_SqlText(If(PI_KaisyaCd <> "", PI_KaisyaCd, gstrKaiCd)) & "' "
                 objRet = gcnnMain.RunSql(strSql, lngRows)
 
                 If objRet = 0 Then

@@ -9,6 +9,11 @@ Public Class ProgramStartTests
     <Theory>
     <InlineData("M66")>
     <InlineData("LZ14")>
+    <InlineData("C11")>
+    <InlineData("DR61")>
+    <InlineData("DR63")>
+    <InlineData("DL65")>
+    <InlineData("M50")>
     Public Sub Program_starts_from_the_menu_and_shows_its_main_form(ByVal PI_PgId As String)
         Using runner As New ProgramRunner(PI_PgId)
             Dim handle As IntPtr = runner.Start()
