@@ -5,6 +5,8 @@ set -euo pipefail
 cd "$(dirname "$0")"
 [ -f out/Bin/FkHb_Menu.exe ] || bash build.sh
 bash stubs/SqlServer/start.sh
+prn_env=$(bash stubs/Printer/start.sh)
+eval "$prn_env"
 export MONO_IOMAP=all
 # programs start other programs by paths built with backslashes: let Mono find the shared DLLs in Bin
 export MONO_PATH="$PWD/out/Bin"

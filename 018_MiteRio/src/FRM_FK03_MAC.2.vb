@@ -376,7 +376,7 @@ Partial Public Class FRM_FK03_MAC
                 ' it. The instance, its result DataSet and its settings section therefore survive
                 ' for the next show. The selected row is captured before hiding so the caller can
                 ' read m_nSelectRowIdx.
-                If m_SansyoInfo.LetFormClose = False Then
+                If FK03Mac.m_SansyoInfo.LetFormClose = False Then
                     With spd1_Main
                         '選択されている行を取得
                         If m_InitialCond.CanMultiSelect = True Then

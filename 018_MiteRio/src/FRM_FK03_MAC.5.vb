@@ -53,7 +53,7 @@ Partial Public Class FRM_FK03_MAC
 
             ' Cleared first so rows from an earlier attempt are never handed back with the new
             ' ones.
-            m_SansyoInfo.SelLst.Clear()
+            FK03Mac.m_SansyoInfo.SelLst.Clear()
 
             '**************************************************
             'スプレッドがマルチセレクトの時は選択行すべてを返す
@@ -75,8 +75,8 @@ Partial Public Class FRM_FK03_MAC
                     For intRowLoop As Integer = spdRange.Row To spdRange.Row + spdRange.RowCount - 1
                         dr = _resultDataSet.Tables(0).Rows(intRowLoop)
 
-                        SetToStruct(dr, udtRowData)
-                        m_SansyoInfo.SelLst.Add(udtRowData)
+                        FK03Mac.SetToStruct(dr, udtRowData)
+                        FK03Mac.m_SansyoInfo.SelLst.Add(udtRowData)
                     Next intRowLoop
                 Next spdRange
             Else
@@ -88,15 +88,15 @@ Partial Public Class FRM_FK03_MAC
                 Then Exit Sub
 
                 dr = _resultDataSet.Tables(0).Rows(spd1_Main.ActiveRowIndex)
-                SetToStruct(dr, udtRowData)
-                m_SansyoInfo.SelLst.Add(udtRowData)
+                FK03Mac.SetToStruct(dr, udtRowData)
+                FK03Mac.m_SansyoInfo.SelLst.Add(udtRowData)
             End If
 
             '処理結果の受け渡し
-            If m_SansyoInfo.SelLst.Count > 0 Then
+            If FK03Mac.m_SansyoInfo.SelLst.Count > 0 Then
                 ' The caller reads IsSelected. The form closes only when at least one row was
                 ' collected, so an empty selection keeps the screen open.
-                m_SansyoInfo.IsSelected = True
+                FK03Mac.m_SansyoInfo.IsSelected = True
 
                 Me.Close()
             End If

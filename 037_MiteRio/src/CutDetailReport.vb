@@ -478,8 +478,8 @@ Module CutDetailReport
                     Select Case MDL_LZ63_Main.m_curJoken.Key(intNo)
                         Case "受注No"
                             _Sql.Append("CUT.JYU_NO ASC, CUT.JMEI_SEQ ASC ")
-                            PI_Joken.ColNm_Key(intNo) = "SOUKO_CD"
-                            PI_Joken.ColNm_KeyRm(intNo) = "SOUKO_RM"
+                            PI_Joken.ColNm_Key(intNo) = "JYU_NO"
+                            PI_Joken.ColNm_KeyRm(intNo) = "JYU_NO"
                         Case "倉庫"
                             _Sql.Append("CUT.SOUKO_CD ASC ")
                             PI_Joken.ColNm_Key(intNo) = "SOUKO_CD"

@@ -320,11 +320,11 @@ Module SlipQueryModule
         Try
             ' Saved as integer text, for example Space becomes "2", which is the form
             ' ReadUnyo_Kyoyu converts back.
-            FK01_WriteUnyoInfo(C_PG_ID, "", "SUR_INJI_DEC_ZERO", CInt(m_Joken.SurInjiDecZero).ToString, strErrMsg, True, True, "", "", "")
+            FK01_WriteUnyoInfo(C_PG_ID, "", "SUR_INJI_DEC_ZERO", CInt(m_Joken.SurInjiDecZero).ToString, strErrMsg, True, True, "", "", "", "")
 
-            FK01_WriteUnyoInfo(C_PG_ID, "", "JUR_INJI_DEC_ZERO", CInt(m_Joken.JurInjiDecZero).ToString, strErrMsg, True, True, "", "", "")
+            FK01_WriteUnyoInfo(C_PG_ID, "", "JUR_INJI_DEC_ZERO", CInt(m_Joken.JurInjiDecZero).ToString, strErrMsg, True, True, "", "", "", "")
 
-            FK01_WriteUnyoInfo(C_PG_ID, "", "SUNPOU_INJI_DEC_ZERO", CInt(m_Joken.SunpouInjiDecZero).ToString, strErrMsg, True, True, "", "", "")
+            FK01_WriteUnyoInfo(C_PG_ID, "", "SUNPOU_INJI_DEC_ZERO", CInt(m_Joken.SunpouInjiDecZero).ToString, strErrMsg, True, True, "", "", "", "")
         Catch ex As Exception
         End Try
     End Sub

@@ -82,7 +82,7 @@ Module MDL_LU43_Main
                 Exit Try
             End If
 
-            Call CompanyGlobals.FK01_WriteOpeLog("起動", "")
+            Call FK01.FK01_WriteOpeLog("起動", "")
 
             '処理の実行
             Using frmMain As New SalesPerformanceForm()
@@ -94,7 +94,7 @@ Module MDL_LU43_Main
             End Using
 
             ' 終了処理
-            Call CompanyGlobals.FK01_Finalize()
+            Call FK01.FK01_Finalize()
 
         Catch oExcept As Exception
             'エラーでの終了 *********************************************************

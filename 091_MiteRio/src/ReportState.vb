@@ -113,8 +113,8 @@ Module ReportState
 
             ' The business code is prefilled with the login business only when the shared setting
             ' selects LoginJigyou. Otherwise it starts blank.
-            If CompanyGlobals.gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then          '事業コード       
-                Me.JigyouCd = CompanyGlobals.gstrInpJigyou
+            If FK01.gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then          '事業コード       
+                Me.JigyouCd = FK01.gstrInpJigyou
             Else
                 Me.JigyouCd = ""
             End If

@@ -1,5 +1,5 @@
 Partial Class SalesPerformanceForm
-    Inherits MiteRio.BaseReportForm
+    Inherits FRM_COM01_001
 
     Friend WithEvents Panel1 As System.Windows.Forms.Panel
     Friend WithEvents Label1 As System.Windows.Forms.Label

@@ -5,7 +5,7 @@ Imports GrapeCity
 Imports MiteRio.MDL_LU43_Main
 
 Partial Public Class SalesPerformanceForm
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 
     '=========================================================================
     '処 理 名：初期処理
@@ -19,7 +19,7 @@ Partial Public Class SalesPerformanceForm
         InitializeComponent()
 
         Dim strMsg As String = ""
-        Dim typHanbInfo As CompanyGlobals.gtypHanbInfo = Nothing
+        Dim typHanbInfo As FK01.gtypHanbInfo = Nothing
         Dim strBasYmd As String = ""
         Dim strErrMsg As String = ""
 
@@ -44,7 +44,7 @@ Partial Public Class SalesPerformanceForm
 
             '前回使用したプリンタを優先する
             '   INIから前回使用したプリンタ名を取得する（不揮発）
-            If Com05.Com05_IniGet(CompanyGlobals.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", strBuff) = 0 And strBuff <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", strBuff) = 0 And strBuff <> "" Then
                 ' This key is read from the section named Me.Name with "002" replaced by "001",
                 ' not from this form's own section as the window keys are.
                 strPrinterNmTmp = Trim(strBuff)
@@ -82,7 +82,7 @@ Partial Public Class SalesPerformanceForm
             End If
 
             'ウィンドウの状態復元
-            If Com05.Com05_IniGet(CompanyGlobals.gstrMyPgIniFullPath, Me.Name, "WindowState", strBuff) = 0 And strBuff <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strBuff) = 0 And strBuff <> "" Then
                 ' The INI text is compared with the enum as a number, which matches the
                 ' CInt(WindowState) written on closing. A saved Minimized state skips all size and
                 ' position restore.
@@ -92,21 +92,21 @@ Partial Public Class SalesPerformanceForm
 
                 ElseIf strBuff <> FormWindowState.Minimized Then
                     'ウィンドウの状態=通常
-                    If Com05.Com05_IniGet(CompanyGlobals.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strBuff) = 0 And strBuff <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strBuff) = 0 And strBuff <> "" Then
                         'ウィンドウの幅
                         Me.Width = CInt(strBuff)
                     End If
                     ' CInt on non-numeric INI text throws. The Catch then shows the message and
                     ' sets DialogResult to Abort.
-                    If Com05.Com05_IniGet(CompanyGlobals.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strBuff) = 0 And strBuff <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strBuff) = 0 And strBuff <> "" Then
                         'ウィンドウの高さ
                         Me.Height = CInt(strBuff)
                     End If
-                    If Com05.Com05_IniGet(CompanyGlobals.gstrMyPgIniFullPath, Me.Name, "GamenTop", strBuff) = 0 And strBuff <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strBuff) = 0 And strBuff <> "" Then
                         'ウィンドウの上端位置
                         Me.Top = CInt(strBuff)
                     End If
-                    If Com05.Com05_IniGet(CompanyGlobals.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strBuff) = 0 And strBuff <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strBuff) = 0 And strBuff <> "" Then
                         'ウィンドウの左端位置
                         Me.Left = CInt(strBuff)
                     End If
@@ -114,7 +114,7 @@ Partial Public Class SalesPerformanceForm
             End If
 
             'テンプレート名を定義する
-            m_ExcelTemplateNm = "SeldaFen_ListFmt" & CompanyGlobals.gstrPgID & "_" & CompanyGlobals.gstrPgNm & ".xlsx"
+            m_ExcelTemplateNm = "FkHb_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
 
             '帳票固有の定義の初期化
             m_Joken.Initialize()
@@ -138,10 +138,10 @@ Partial Public Class SalesPerformanceForm
 
             '半期情報を取得する
             typHanbInfo.Initialize()
-            Call CompanyGlobals.FK01_CalcKessanYmd(Trim(txtKikanFr.Text), strBasYmd)
+            Call FK01.FK01_CalcKessanYmd(Trim(txtKikanFr.Text), strBasYmd)
             ' Success needs both a zero return and an empty message. Otherwise period 2 falls back
             ' to the current month, the same as period 1.
-            If CompanyGlobals.FK01_GetHanbInfo(strBasYmd, typHanbInfo, strErrMsg) = 0 And strErrMsg = "" Then
+            If FK01.FK01_GetHanbInfo(strBasYmd, typHanbInfo, strErrMsg) = 0 And strErrMsg = "" Then
                 txtKikanFr2.Text = typHanbInfo.FROM_YMD
                 txtKikanTo2.Text = typHanbInfo.TO_YMD
             Else
@@ -155,12 +155,12 @@ Partial Public Class SalesPerformanceForm
             txtTitleCdTo.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Toksk
 
             '表題の設定
-            BannerRadio1.Text = CompanyGlobals.gstrHIN_BNR1
-            BannerRadio2.Text = CompanyGlobals.gstrHIN_BNR2
-            BannerRadio3.Text = CompanyGlobals.gstrHIN_BNR3
-            BannerRadio4.Text = CompanyGlobals.gstrHIN_BNR4
-            BannerRadio5.Text = CompanyGlobals.gstrHIN_BNR5
-            BannerRadio6.Text = CompanyGlobals.gstrHIN_BNR6
+            BannerRadio1.Text = FK01.gstrHIN_BNR1
+            BannerRadio2.Text = FK01.gstrHIN_BNR2
+            BannerRadio3.Text = FK01.gstrHIN_BNR3
+            BannerRadio4.Text = FK01.gstrHIN_BNR4
+            BannerRadio5.Text = FK01.gstrHIN_BNR5
+            BannerRadio6.Text = FK01.gstrHIN_BNR6
 
             ' These defaults are not stored in m_Joken, so they are the same on every open.
             radSeq.Checked = True
@@ -202,7 +202,7 @@ Partial Public Class SalesPerformanceForm
 
         Try
             'プログラム固有の前処理
-            If CompanyGlobals.FK01_UpdateActivePG(CompanyGlobals.gstrPgID, Me.Handle, strErrMsg) < 0 Then
+            If FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, strErrMsg) < 0 Then
                 ' Exit Sub still runs Finally. A non-empty strErrMsg switches the form to InitErr;
                 ' an empty one leaves the mode unchanged.
                 Exit Sub
@@ -232,20 +232,20 @@ Partial Public Class SalesPerformanceForm
     '処理説明：フォームクローズ時処理
     '=========================================================================
     Private Sub FRM_LU41_001_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        CompanyGlobals.FK01_WriteOpeLog("終了", "")       '操作ログ
+        FK01.FK01_WriteOpeLog("終了", "")       '操作ログ
 
         'ウィンドウの状態保存
-        Com05.Com05_IniSet(CompanyGlobals.gstrMyPgIniFullPath, Me.Name, "WindowState", CInt(Me.WindowState))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CInt(Me.WindowState))
 
         ' When the form is maximized or minimized, the bounds saved here are those of that state.
         ' The load code applies them only when the saved state is neither Maximized nor Minimized.
-        Com05.Com05_IniSet(CompanyGlobals.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
         'ウィンドウの幅
-        Com05.Com05_IniSet(CompanyGlobals.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
         'ウィンドウの高さ
-        Com05.Com05_IniSet(CompanyGlobals.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
         'ウィンドウの上端位置
-        Com05.Com05_IniSet(CompanyGlobals.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
         'ウィンドウの左端位置
 
         WriteIni()  'ＩＮＩ保存
@@ -312,12 +312,12 @@ Partial Public Class SalesPerformanceForm
             strSql = strSql & "   HWND <> 0 AND "
             ' Single quotes are doubled so that a quote inside a value cannot end the SQL literal.
             strSql = strSql & "   PG_ID = '" & Replace(PI_PgId, "'", "''") & "' AND "
-            strSql = strSql & "   TANID = '" & Replace(CompanyGlobals.gstrTanmatu, "'", "''") & "' AND "
-            strSql = strSql & "   KAISYA_CD = '" & Replace(CompanyGlobals.CompanyCode, "'", "''") & "' "
+            strSql = strSql & "   TANID = '" & Replace(FK01.gstrTanmatu, "'", "''") & "' AND "
+            strSql = strSql & "   KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
             '実行
             datSet = New DataSet
-            typErrInfo = CompanyGlobals.gcnnMain.ExecuteAdapter(strSql, datSet, "")
+            typErrInfo = FK01.gcnnMain.ExecuteAdapter(strSql, datSet, "")
 
             If typErrInfo < 0 Then
                 '取得エラー

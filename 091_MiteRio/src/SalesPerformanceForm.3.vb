@@ -1,7 +1,7 @@
 Option Explicit On
 
 Partial Public Class SalesPerformanceForm
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 
     Protected Overrides Sub SubF10Syori()
         ' Steps from the settings lines through the preview only run via Exit Sub or to the end,
@@ -13,20 +13,20 @@ Partial Public Class SalesPerformanceForm
             Me.Enabled = False
             Me.Cursor = Cursors.WaitCursor
             'デザインファイル存在チェック
-            If Com05_CheckFileExist(CompanyGlobals.gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> 0 Then
-                strErr = "デザインファイルがありません" & vbCrLf & "(" & CompanyGlobals.gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
+            If Com05_CheckFileExist(FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> 0 Then
+                strErr = "デザインファイルがありません" & vbCrLf & "(" & FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
                 Exit Sub
             End If
 
             'プリンタ名を保存して読み込み
-            Com05.Com05_IniSet(CompanyGlobals.gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", Me.cboPrinter.SelectedItem.Text)
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", Me.cboPrinter.SelectedItem.Text)
             Dim strPrinterNm As String = ""
             Dim blnPreview As Boolean = False
             Dim adr As String = ""
 
             ' The name is read back from the ini file just written, so strPrinterNm is the stored
             ' value, not the combo item itself.
-            Com05.Com05_IniGet(CompanyGlobals.gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", strPrinterNm)
+            Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", strPrinterNm)
 
             'プリンタチェック
             Dim strCheckPrinter As String = ""
@@ -71,13 +71,13 @@ Partial Public Class SalesPerformanceForm
             '各種情報をセット
             If Me.radSeq.Checked = True Then
                 strTyohyo = Me.radSeq.Text
-                m_Joken.Tyohyo = ReportState.TyohyoKind.SequentialSummary
+                m_Joken.ReportFormat = ReportState.TyohyoKind.SequentialSummary
             ElseIf Me._customerRadio.Checked = True Then
                 strTyohyo = Me._customerRadio.Text
-                m_Joken.Tyohyo = ReportState.TyohyoKind.Toksk
+                m_Joken.ReportFormat = ReportState.TyohyoKind.Toksk
             ElseIf Me._itemBannerRadio.Checked = True Then
                 strTyohyo = Me._itemBannerRadio.Text
-                m_Joken.Tyohyo = ReportState.TyohyoKind.ProductBanner
+                m_Joken.ReportFormat = ReportState.TyohyoKind.ProductBanner
                 ' HinBnrSelect is only set for item-group layouts; group 6 is used when none of 1
                 ' to 5 is checked, and other layouts leave the previous value in place.
                 If Me.BannerRadio1.Checked = True Then
@@ -96,13 +96,13 @@ Partial Public Class SalesPerformanceForm
 
             ElseIf Me._itemRadio.Checked = True Then
                 strTyohyo = Me._itemRadio.Text
-                m_Joken.Tyohyo = ReportState.TyohyoKind.ProductSummary
+                m_Joken.ReportFormat = ReportState.TyohyoKind.ProductSummary
             ElseIf Me.radTan.Checked = True Then
                 strTyohyo = Me.radTan.Text
-                m_Joken.Tyohyo = ReportState.TyohyoKind.Tanto
+                m_Joken.ReportFormat = ReportState.TyohyoKind.Tanto
             ElseIf Me._itemBannerItemRadio.Checked = True Then
                 strTyohyo = Me._itemBannerItemRadio.Text
-                m_Joken.Tyohyo = ReportState.TyohyoKind.HinBnrHin
+                m_Joken.ReportFormat = ReportState.TyohyoKind.HinBnrHin
                 If Me.BannerRadio1.Checked = True Then
                     m_Joken.HinBnrSelect = ReportState.ProductGroup.HinBnr1
                 ElseIf Me.BannerRadio2.Checked = True Then
@@ -118,13 +118,13 @@ Partial Public Class SalesPerformanceForm
                 End If
             ElseIf Me.radTan_Seq.Checked = True Then
                 strTyohyo = Me.radTan_Seq.Text
-                m_Joken.Tyohyo = ReportState.TyohyoKind.TanSeq
+                m_Joken.ReportFormat = ReportState.TyohyoKind.TanSeq
             ElseIf Me.radTan_Tok.Checked = True Then
                 strTyohyo = Me.radTan_Tok.Text
-                m_Joken.Tyohyo = ReportState.TyohyoKind.TanToksk
+                m_Joken.ReportFormat = ReportState.TyohyoKind.TanToksk
             ElseIf Me.radTan_HinBnr.Checked = True Then
                 strTyohyo = Me.radTan_HinBnr.Text
-                m_Joken.Tyohyo = ReportState.TyohyoKind.TanHinBnr
+                m_Joken.ReportFormat = ReportState.TyohyoKind.TanHinBnr
                 If Me.BannerRadio1.Checked = True Then
                     m_Joken.HinBnrSelect = ReportState.ProductGroup.HinBnr1
                 ElseIf Me.BannerRadio2.Checked = True Then
@@ -140,10 +140,10 @@ Partial Public Class SalesPerformanceForm
                 End If
             ElseIf Me.radTan_Hin.Checked = True Then
                 strTyohyo = Me.radTan_Hin.Text
-                m_Joken.Tyohyo = ReportState.TyohyoKind.TanHin
+                m_Joken.ReportFormat = ReportState.TyohyoKind.TanHin
             ElseIf Me._customerItemRadio.Checked = True Then
                 strTyohyo = Me._customerItemRadio.Text
-                m_Joken.Tyohyo = ReportState.TyohyoKind.TokHin
+                m_Joken.ReportFormat = ReportState.TyohyoKind.TokHin
 
             End If
 
@@ -176,7 +176,7 @@ Partial Public Class SalesPerformanceForm
             End If
 
             'ログを書き込む
-            CompanyGlobals.FK01_WriteOpeLog("印刷", strTyohyo & ", 期間1: " & Me.txtKikanFr.Text &
+            FK01.FK01_WriteOpeLog("印刷", strTyohyo & ", 期間1: " & Me.txtKikanFr.Text &
                     " ～ " & Me.txtKikanTo.Text & ", 事業所：" & Me.BusinessCombo.Text)
 
             ' The run was already logged above, so a failed fetch or an empty result still leaves
@@ -208,7 +208,7 @@ Partial Public Class SalesPerformanceForm
 
 
             ' The screen is brought to the front before the progress dialog closes.
-            Call CompanyGlobals.FK01_FncToTopGamen(Me.Handle, strErr)
+            Call FK01.FK01_FncToTopGamen(Me.Handle, strErr)
 
             m_frmSyori.Close()
             ' Clearing the reference stops Finally from closing the dialog a second time.
@@ -217,7 +217,7 @@ Partial Public Class SalesPerformanceForm
             Dim frmReport As FRM_COM01_Preview
 
             ' The printer passed here is the one settled above, also used by PrintDirect.
-            frmReport = New FRM_COM01_Preview("売上実績表", CompanyGlobals.gstrMyTmpDirNm & "\売上実績表", strCheckPrinter)
+            frmReport = New FRM_COM01_Preview("売上実績表", FK01.gstrMyTmpDirNm & "\売上実績表", strCheckPrinter)
             frmReport.SetDocument(XlsxReport1.GetDocument("売上実績表"))
 
             If Me.chkPreview.Checked = True Then
@@ -247,7 +247,7 @@ Partial Public Class SalesPerformanceForm
             Try
 
                 If m_frmSyori IsNot Nothing Then
-                    Call CompanyGlobals.FK01_FncToTopGamen(Me.Handle, "")
+                    Call FK01.FK01_FncToTopGamen(Me.Handle, "")
                     m_frmSyori.Close()
                     m_frmSyori = Nothing
 

@@ -2,7 +2,7 @@ Imports GrapeCity.Win.Editors
 Imports AdvanceSoftware.VBReport
 
 Partial Public Class SalesPerformanceForm
- Inherits BaseReportForm
+ Inherits FRM_COM01_001
 
 #Region " Excel実行 "
 
@@ -54,7 +54,7 @@ Partial Public Class SalesPerformanceForm
                 MDL_LU43_Main.m_frmSyori.SetBarValue(sem_DataTable.Rows.Count + 1, 0, 0)
 
                 'テンプレートファイル名設定
-                .FileName = CompanyGlobals.gstrXlsDirNm & "\" & m_ExcelTemplateNm
+                .FileName = FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm
 
                 'オープン
 
@@ -224,7 +224,7 @@ Partial Public Class SalesPerformanceForm
                         ' Str gives non-negative numbers a leading space, so the ratio goes into
                         ' the cell as text, not as a number.
                         gnkrtr1 = Str(CalcArariRitu(CType(sem_DataTable.Rows(i).Item("JUNURI_1"), Decimal), CType(sem_DataTable.Rows(i).Item("GENKA_1"), Decimal)))      '粗利率
-                        gnkrtr1 = CommonFunctions.ToEffectiveDigit_Zero(gnkrtr1, 1)
+                        gnkrtr1 = Com06.ToEffectiveDigit_Zero(gnkrtr1, 1)
                         .Cell("**粗利率1", 0, w_outRow).Value = gnkrtr1
                         ' Gross profit is net sales minus cost. For example, 10,000 - 7,500 gives
                         ' 2,500.
@@ -236,7 +236,7 @@ Partial Public Class SalesPerformanceForm
                         .Cell("**経費額2", 0, w_outRow).Value = CType(sem_DataTable.Rows(i).Item("KEIHI_2"), Decimal)            '経費額２
                         .Cell("**純売上額2", 0, w_outRow).Value = CType(sem_DataTable.Rows(i).Item("JUNURI_2"), Decimal)         '純売上額２
                         gnkrtr2 = Str(CalcArariRitu(CType(sem_DataTable.Rows(i).Item("JUNURI_2"), Decimal), CType(sem_DataTable.Rows(i).Item("GENKA_2"), Decimal)))      '粗利率
-                        gnkrtr2 = CommonFunctions.ToEffectiveDigit_Zero(gnkrtr2, 1)
+                        gnkrtr2 = Com06.ToEffectiveDigit_Zero(gnkrtr2, 1)
                         .Cell("**粗利率2", 0, w_outRow).Value = gnkrtr2
                         .Cell("**粗利額2", 0, w_outRow).Value = Decimal.Subtract(CType(sem_DataTable.Rows(i).Item("JUNURI_2"), Decimal), CType(sem_DataTable.Rows(i).Item("GENKA_2"), Decimal))
 
@@ -339,7 +339,7 @@ Partial Public Class SalesPerformanceForm
                         .Cell("**返品値引額1", 0, w_outRow).Value = Decimal.Add(Decimal.Add(CDec(sem_DataTable.Rows(i).Item("HENHIN_1")), CDec(sem_DataTable.Rows(i).Item("NEBIKI_1"))), CDec(sem_DataTable.Rows(i).Item("KEIHI_1")))    '返品値引額１
                         .Cell("**純売上額1", 0, w_outRow).Value = CType(sem_DataTable.Rows(i).Item("JUNURI_1"), Decimal)         '純売上額１
                         gnkrtr1 = Str(CalcArariRitu(CType(sem_DataTable.Rows(i).Item("JUNURI_1"), Decimal), CType(sem_DataTable.Rows(i).Item("GENKA_1"), Decimal)))      '粗利率
-                        gnkrtr1 = CommonFunctions.ToEffectiveDigit_Zero(gnkrtr1, 1)
+                        gnkrtr1 = Com06.ToEffectiveDigit_Zero(gnkrtr1, 1)
                         .Cell("**粗利率1", 0, w_outRow).Value = gnkrtr1
                         .Cell("**粗利額1", 0, w_outRow).Value = Decimal.Subtract(CType(sem_DataTable.Rows(i).Item("JUNURI_1"), Decimal), CType(sem_DataTable.Rows(i).Item("GENKA_1"), Decimal))
 
@@ -353,7 +353,7 @@ Partial Public Class SalesPerformanceForm
                         .Cell("**返品値引額2", 0, w_outRow).Value = Decimal.Add(Decimal.Add(CDec(sem_DataTable.Rows(i).Item("HENHIN_2")), CDec(sem_DataTable.Rows(i).Item("NEBIKI_2"))), CDec(sem_DataTable.Rows(i).Item("KEIHI_2")))    '返品値引額２
                         .Cell("**純売上額2", 0, w_outRow).Value = CType(sem_DataTable.Rows(i).Item("JUNURI_2"), Decimal)         '純売上額２
                         gnkrtr2 = Str(CalcArariRitu(CType(sem_DataTable.Rows(i).Item("JUNURI_2"), Decimal), CType(sem_DataTable.Rows(i).Item("GENKA_2"), Decimal)))      '粗利率
-                        gnkrtr2 = CommonFunctions.ToEffectiveDigit_Zero(gnkrtr2, 1)
+                        gnkrtr2 = Com06.ToEffectiveDigit_Zero(gnkrtr2, 1)
 
                         .Cell("**粗利率2", 0, w_outRow).Value = gnkrtr2
                         .Cell("**粗利額2", 0, w_outRow).Value = Decimal.Subtract(CType(sem_DataTable.Rows(i).Item("JUNURI_2"), Decimal), CType(sem_DataTable.Rows(i).Item("GENKA_2"), Decimal))
@@ -524,7 +524,7 @@ Partial Public Class SalesPerformanceForm
                 End If
 
                 ' A TyohyoKind not listed here leaves the sheet name unchanged.
-                Select Case MDL_LU43_Main.m_Joken.Tyohyo
+                Select Case MDL_LU43_Main.m_Joken.ReportFormat
                     Case ReportState.TyohyoKind.ProductSummary
                         .Page.Name = "商品別売上実績表"
                     Case ReportState.TyohyoKind.ProductBanner

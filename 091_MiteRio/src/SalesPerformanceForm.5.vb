@@ -1,7 +1,7 @@
 Imports AdvanceSoftware.VBReport
 
 Partial Public Class SalesPerformanceForm
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' シート毎のページカット
@@ -80,8 +80,8 @@ Partial Public Class SalesPerformanceForm
         '帳票固定項目
 
         'ヘッダー
-        xls.Cell("**会社コード", 0, 0).Value = CompanyGlobals.CompanyCode                               '会社コード
-        xls.Cell("**会社略名", 0, 0).Value = CompanyGlobals.gstrKaiRyk                                  '会社略名
+        xls.Cell("**会社コード", 0, 0).Value = FK01.gstrKaiCd                               '会社コード
+        xls.Cell("**会社略名", 0, 0).Value = FK01.gstrKaiRyk                                  '会社略名
         ' InvariantInfo keeps "/" as the separator. With the current culture, the "/" in the
         ' pattern would become that culture's date separator.
         xls.Cell("**作成日", 0, 0).Value = Now.ToString("yyyy/MM/dd", _
@@ -101,11 +101,11 @@ Partial Public Class SalesPerformanceForm
                 End If
 
                 ' Kind 0 selects billing party. Any kind other than customer and 0 falls to staff.
-                If m_Joken.Tyohyo = ReportState.TyohyoKind.Toksk Then
+                If m_Joken.ReportFormat = ReportState.TyohyoKind.Toksk Then
                     'タイトル
                     xls.Cell("**タイトル", 0, 0).Value = "得 意 先 別 売 上 実 績 表"
                     xls.Cell("**名称", 0, 0).Value = "得 意 先 名"
-                ElseIf m_Joken.Tyohyo = 0 Then
+                ElseIf m_Joken.ReportFormat = 0 Then
                     'タイトル
                     xls.Cell("**タイトル", 0, 0).Value = "請 求 先 別 売 上 実 績 表"
                     xls.Cell("**名称", 0, 0).Value = "請 求 先 名"
@@ -118,21 +118,21 @@ Partial Public Class SalesPerformanceForm
             Else    '商品別
                 ' Product summary omits the grouping line. A HinBnrSelect that matches no case
                 ' leaves the cell unwritten.
-                If m_Joken.Tyohyo <> ReportState.TyohyoKind.ProductSummary Then
+                If m_Joken.ReportFormat <> ReportState.TyohyoKind.ProductSummary Then
                     '商品分類
                     Select Case m_Joken.HinBnrSelect
                         Case ReportState.ProductGroup.HinBnr1
-                            xls.Cell("**商品分類", 0, 0).Value = "商品分類：" & CompanyGlobals.gstrHIN_BNR1
+                            xls.Cell("**商品分類", 0, 0).Value = "商品分類：" & FK01.gstrHIN_BNR1
                         Case ReportState.ProductGroup.HinBnr2
-                            xls.Cell("**商品分類", 0, 0).Value = "商品分類：" & CompanyGlobals.gstrHIN_BNR2
+                            xls.Cell("**商品分類", 0, 0).Value = "商品分類：" & FK01.gstrHIN_BNR2
                         Case ReportState.ProductGroup.HinBnr3
-                            xls.Cell("**商品分類", 0, 0).Value = "商品分類：" & CompanyGlobals.gstrHIN_BNR3
+                            xls.Cell("**商品分類", 0, 0).Value = "商品分類：" & FK01.gstrHIN_BNR3
                         Case ReportState.ProductGroup.HinBnr4
-                            xls.Cell("**商品分類", 0, 0).Value = "商品分類：" & CompanyGlobals.gstrHIN_BNR4
+                            xls.Cell("**商品分類", 0, 0).Value = "商品分類：" & FK01.gstrHIN_BNR4
                         Case ReportState.ProductGroup.HinBnr5
-                            xls.Cell("**商品分類", 0, 0).Value = "商品分類：" & CompanyGlobals.gstrHIN_BNR5
+                            xls.Cell("**商品分類", 0, 0).Value = "商品分類：" & FK01.gstrHIN_BNR5
                         Case ReportState.ProductGroup.HinBnr6
-                            xls.Cell("**商品分類", 0, 0).Value = "商品分類：" & CompanyGlobals.gstrHIN_BNR6
+                            xls.Cell("**商品分類", 0, 0).Value = "商品分類：" & FK01.gstrHIN_BNR6
                     End Select
                 End If
 
@@ -141,7 +141,7 @@ Partial Public Class SalesPerformanceForm
                                                                      & " ～ " & m_Joken.TitleCdTo & " " & m_Joken.TitleNmTo
                 End If
 
-                If m_Joken.Tyohyo = ReportState.TyohyoKind.ProductBanner Then
+                If m_Joken.ReportFormat = ReportState.TyohyoKind.ProductBanner Then
                     'タイトル
                     xls.Cell("**タイトル", 0, 0).Value = "商 品 分 類 別 売 上 実 績 表"
                     xls.Cell("**名称", 0, 0).Value = "商 品 分 類 名"
@@ -164,7 +164,7 @@ Partial Public Class SalesPerformanceForm
                                                                  & " ～ " & m_Joken.TitleCdTo2 & " " & m_Joken.TitleNmTo2
             End If
 
-            If m_Joken.Tyohyo = ReportState.TyohyoKind.TanSeq Then
+            If m_Joken.ReportFormat = ReportState.TyohyoKind.TanSeq Then
                 'タイトル
                 xls.Cell("**タイトル", 0, 0).Value = "担 当 者 別 請 求 先 別 売 上 実 績 表"
                 ' With KaiSheet set only **名称 is filled. Otherwise the outer and inner names go to
@@ -188,23 +188,23 @@ Partial Public Class SalesPerformanceForm
 
         Else
             '商品分類
-            If m_Joken.Tyohyo = ReportState.TyohyoKind.HinBnrHin Or _
-               m_Joken.Tyohyo = ReportState.TyohyoKind.TanHinBnr Then
+            If m_Joken.ReportFormat = ReportState.TyohyoKind.HinBnrHin Or _
+               m_Joken.ReportFormat = ReportState.TyohyoKind.TanHinBnr Then
                 ' This branch takes flags 3 and 5 and any value not handled above. The grouping
                 ' label is set only for HinBnrHin and TanHinBnr.
                 Select Case m_Joken.HinBnrSelect
                     Case ReportState.ProductGroup.HinBnr1
-                        xls.Cell("**商品分類", 0, 0).Value = "商品分類：" & CompanyGlobals.gstrHIN_BNR1
+                        xls.Cell("**商品分類", 0, 0).Value = "商品分類：" & FK01.gstrHIN_BNR1
                     Case ReportState.ProductGroup.HinBnr2
-                        xls.Cell("**商品分類", 0, 0).Value = "商品分類：" & CompanyGlobals.gstrHIN_BNR2
+                        xls.Cell("**商品分類", 0, 0).Value = "商品分類：" & FK01.gstrHIN_BNR2
                     Case ReportState.ProductGroup.HinBnr3
-                        xls.Cell("**商品分類", 0, 0).Value = "商品分類：" & CompanyGlobals.gstrHIN_BNR3
+                        xls.Cell("**商品分類", 0, 0).Value = "商品分類：" & FK01.gstrHIN_BNR3
                     Case ReportState.ProductGroup.HinBnr4
-                        xls.Cell("**商品分類", 0, 0).Value = "商品分類：" & CompanyGlobals.gstrHIN_BNR4
+                        xls.Cell("**商品分類", 0, 0).Value = "商品分類：" & FK01.gstrHIN_BNR4
                     Case ReportState.ProductGroup.HinBnr5
-                        xls.Cell("**商品分類", 0, 0).Value = "商品分類：" & CompanyGlobals.gstrHIN_BNR5
+                        xls.Cell("**商品分類", 0, 0).Value = "商品分類：" & FK01.gstrHIN_BNR5
                     Case ReportState.ProductGroup.HinBnr6
-                        xls.Cell("**商品分類", 0, 0).Value = "商品分類：" & CompanyGlobals.gstrHIN_BNR6
+                        xls.Cell("**商品分類", 0, 0).Value = "商品分類：" & FK01.gstrHIN_BNR6
                 End Select
             End If
 
@@ -219,7 +219,7 @@ Partial Public Class SalesPerformanceForm
             End If
 
             ' Any kind not listed here falls to staff by product.
-            If m_Joken.Tyohyo = ReportState.TyohyoKind.HinBnrHin Then
+            If m_Joken.ReportFormat = ReportState.TyohyoKind.HinBnrHin Then
                 'タイトル
                 xls.Cell("**タイトル", 0, 0).Value = "商 品 分 類 別 商 品 別 売 上 実 績 表"
                 If m_Joken.KaiSheet = True Then
@@ -228,7 +228,7 @@ Partial Public Class SalesPerformanceForm
                     xls.Cell("**名称1", 0, 0).Value = "商 品 分 類 名"
                     xls.Cell("**名称2", 0, 0).Value = "商 品 名 1"
                 End If
-            ElseIf m_Joken.Tyohyo = ReportState.TyohyoKind.TanHinBnr Then
+            ElseIf m_Joken.ReportFormat = ReportState.TyohyoKind.TanHinBnr Then
                 'タイトル
                 xls.Cell("**タイトル", 0, 0).Value = "担 当 者 別 商 品 分 類 別 売 上 実 績 表"
                 If m_Joken.KaiSheet = True Then
@@ -237,7 +237,7 @@ Partial Public Class SalesPerformanceForm
                     xls.Cell("**名称1", 0, 0).Value = "担 当 者 名"
                     xls.Cell("**名称2", 0, 0).Value = "商 品 分 類 名"
                 End If
-            ElseIf m_Joken.Tyohyo = ReportState.TyohyoKind.TokHin Then
+            ElseIf m_Joken.ReportFormat = ReportState.TyohyoKind.TokHin Then
                 'タイトル
                 xls.Cell("**タイトル", 0, 0).Value = "得 意 先 別 商 品 別 売 上 実 績 表"
                 If m_Joken.KaiSheet = True Then
@@ -265,16 +265,16 @@ Partial Public Class SalesPerformanceForm
             ' set and goes through Com06_DayFmt. The four cases cover open start, open end, both
             ' open and both set.
             xls.Cell("**集計期間1", 0, 0).Value = "【集計期間1】            ～ " _
-                                                & CommonFunctions.Com06_DayFmt(m_Joken.KikanTo)
+                                                & Com06.Com06_DayFmt(m_Joken.KikanTo)
         ElseIf m_Joken.KikanFr <> "        " AndAlso m_Joken.KikanTo = "        " Then
             xls.Cell("**集計期間1", 0, 0).Value = "【集計期間1】 " _
-                                                & CommonFunctions.Com06_DayFmt(m_Joken.KikanFr) & " ～ "
+                                                & Com06.Com06_DayFmt(m_Joken.KikanFr) & " ～ "
         ElseIf m_Joken.KikanFr = "        " AndAlso m_Joken.KikanTo = "        " Then
             xls.Cell("**集計期間1", 0, 0).Value = "【集計期間1】            ～ "
         Else
             xls.Cell("**集計期間1", 0, 0).Value = "【集計期間1】 " _
-                                                & CommonFunctions.Com06_DayFmt(m_Joken.KikanFr) & " ～ " _
-                                                & CommonFunctions.Com06_DayFmt(m_Joken.KikanTo)
+                                                & Com06.Com06_DayFmt(m_Joken.KikanFr) & " ～ " _
+                                                & Com06.Com06_DayFmt(m_Joken.KikanTo)
         End If
 
         '期間2
@@ -283,16 +283,16 @@ Partial Public Class SalesPerformanceForm
             ' Otherwise the cell is not touched.
             If m_Joken.KikanFr2 = "        " AndAlso m_Joken.KikanTo2 <> "        " Then
                 xls.Cell("**集計期間2", 0, 0).Value = "【集計期間2】            ～ " _
-                                                    & CommonFunctions.Com06_DayFmt(m_Joken.KikanTo2)
+                                                    & Com06.Com06_DayFmt(m_Joken.KikanTo2)
             ElseIf m_Joken.KikanFr2 <> "        " AndAlso m_Joken.KikanTo2 = "        " Then
                 xls.Cell("**集計期間2", 0, 0).Value = "【集計期間2】 " _
-                                                    & CommonFunctions.Com06_DayFmt(m_Joken.KikanFr2) & " ～ "
+                                                    & Com06.Com06_DayFmt(m_Joken.KikanFr2) & " ～ "
             ElseIf m_Joken.KikanFr2 = "        " AndAlso m_Joken.KikanTo2 = "        " Then
                 xls.Cell("**集計期間2", 0, 0).Value = "【集計期間2】            ～ "
             Else
                 xls.Cell("**集計期間2", 0, 0).Value = "【集計期間2】 " _
-                                                    & CommonFunctions.Com06_DayFmt(m_Joken.KikanFr2) & " ～ " _
-                                                    & CommonFunctions.Com06_DayFmt(m_Joken.KikanTo2)
+                                                    & Com06.Com06_DayFmt(m_Joken.KikanFr2) & " ～ " _
+                                                    & Com06.Com06_DayFmt(m_Joken.KikanTo2)
             End If
         End If
 

@@ -1,5 +1,5 @@
 Partial Class SalesPerformanceForm
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' Writes one subtotal row at row PI_cy, adds it to the grand totals and clears the subtotal
@@ -43,7 +43,7 @@ Partial Class SalesPerformanceForm
 
             ' The rate goes into the cell as a string, which is why the rate cells get no "#,##0"
             ' format above.
-            stToriPer1 = CommonFunctions.ToEffectiveDigit_Zero(CStr(CalcArariRitu(MDL_LU43_Main.m_Kei.KeiJunuri_1, MDL_LU43_Main.m_Kei.KeiGenka_1)), 1)
+            stToriPer1 = Com06.ToEffectiveDigit_Zero(CStr(CalcArariRitu(MDL_LU43_Main.m_Kei.KeiJunuri_1, MDL_LU43_Main.m_Kei.KeiGenka_1)), 1)
             SCell.Cell("**粗利率1", 0, PI_cy).Value = stToriPer1
             SCell.Cell("**粗利額1", 0, PI_cy).Value = MDL_LU43_Main.m_Kei.KeiArari_1
 
@@ -53,7 +53,7 @@ Partial Class SalesPerformanceForm
             SCell.Cell("**経費額2", 0, PI_cy).Value = MDL_LU43_Main.m_Kei.KeiKeihi_2
             SCell.Cell("**純売上額2", 0, PI_cy).Value = MDL_LU43_Main.m_Kei.KeiJunuri_2
 
-            stToriPer2 = CommonFunctions.ToEffectiveDigit_Zero(CStr(CalcArariRitu(MDL_LU43_Main.m_Kei.KeiJunuri_2, MDL_LU43_Main.m_Kei.KeiGenka_2)), 1)
+            stToriPer2 = Com06.ToEffectiveDigit_Zero(CStr(CalcArariRitu(MDL_LU43_Main.m_Kei.KeiJunuri_2, MDL_LU43_Main.m_Kei.KeiGenka_2)), 1)
             SCell.Cell("**粗利率2", 0, PI_cy).Value = stToriPer2
             SCell.Cell("**粗利額2", 0, PI_cy).Value = MDL_LU43_Main.m_Kei.KeiArari_2
 
@@ -125,7 +125,7 @@ Partial Class SalesPerformanceForm
             SCell.Cell("**返品値引額1", 0, PI_cy).Value = MDL_LU43_Main.m_Kei.KeiNebiki_1 + MDL_LU43_Main.m_Kei.KeiHenhin_1 + MDL_LU43_Main.m_Kei.KeiKeihi_1
             SCell.Cell("**純売上額1", 0, PI_cy).Value = MDL_LU43_Main.m_Kei.KeiJunuri_1
 
-            stToriPer1 = CommonFunctions.ToEffectiveDigit_Zero(CStr(CalcArariRitu(MDL_LU43_Main.m_Kei.KeiJunuri_1, MDL_LU43_Main.m_Kei.KeiGenka_1)), 1)
+            stToriPer1 = Com06.ToEffectiveDigit_Zero(CStr(CalcArariRitu(MDL_LU43_Main.m_Kei.KeiJunuri_1, MDL_LU43_Main.m_Kei.KeiGenka_1)), 1)
             SCell.Cell("**粗利率1", 0, PI_cy).Value = stToriPer1
             SCell.Cell("**粗利額1", 0, PI_cy).Value = MDL_LU43_Main.m_Kei.KeiArari_1
 
@@ -143,7 +143,7 @@ Partial Class SalesPerformanceForm
             SCell.Cell("**返品値引額2", 0, PI_cy).Value = MDL_LU43_Main.m_Kei.KeiNebiki_2 + MDL_LU43_Main.m_Kei.KeiHenhin_2 + MDL_LU43_Main.m_Kei.KeiKeihi_2
             SCell.Cell("**純売上額2", 0, PI_cy).Value = MDL_LU43_Main.m_Kei.KeiJunuri_2
 
-            stToriPer2 = CommonFunctions.ToEffectiveDigit_Zero(CStr(CalcArariRitu(MDL_LU43_Main.m_Kei.KeiJunuri_2, MDL_LU43_Main.m_Kei.KeiGenka_2)), 1)
+            stToriPer2 = Com06.ToEffectiveDigit_Zero(CStr(CalcArariRitu(MDL_LU43_Main.m_Kei.KeiJunuri_2, MDL_LU43_Main.m_Kei.KeiGenka_2)), 1)
             SCell.Cell("**粗利率2", 0, PI_cy).Value = stToriPer2
             SCell.Cell("**粗利額2", 0, PI_cy).Value = MDL_LU43_Main.m_Kei.KeiArari_2
 

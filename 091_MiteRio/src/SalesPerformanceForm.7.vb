@@ -1,5 +1,5 @@
 Partial Public Class SalesPerformanceForm
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 
 #Region "■帳票出力"
 

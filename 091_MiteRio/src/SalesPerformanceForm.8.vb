@@ -6,7 +6,7 @@ Imports FarPoint.Win.Spread.CellType
 Imports MiteRio.FK_LornefenCommon01
 
 Partial Public Class SalesPerformanceForm
-    Inherits MiteRio.BaseReportForm
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' Zero sales returns 0 so the rate never divides by zero.
@@ -32,25 +32,25 @@ Partial Public Class SalesPerformanceForm
 
             ' Only a successful read of exactly "0" clears an option; a missing key, a failed read
             ' or any other value leaves it True.
-            If Com05_IniGet(CompanyGlobals.gstrMyPgIniFullPath, Me.Name, "chkKikanSiyo", strReadBuf) = 0 And strReadBuf = "0" Then
+            If Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "chkKikanSiyo", strReadBuf) = 0 And strReadBuf = "0" Then
                 m_Joken.chkKikanSiyo = False
             Else
                 m_Joken.chkKikanSiyo = True
             End If
 
-            If Com05_IniGet(CompanyGlobals.gstrMyPgIniFullPath, Me.Name, "Jogai_0", strReadBuf) = 0 And strReadBuf = "0" Then
+            If Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "Jogai_0", strReadBuf) = 0 And strReadBuf = "0" Then
                 m_Joken.Jogai_0 = False
             Else
                 m_Joken.Jogai_0 = True
             End If
 
-            If Com05_IniGet(CompanyGlobals.gstrMyPgIniFullPath, Me.Name, "KaiSheet", strReadBuf) = 0 And strReadBuf = "0" Then
+            If Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "KaiSheet", strReadBuf) = 0 And strReadBuf = "0" Then
                 m_Joken.KaiSheet = False
             Else
                 m_Joken.KaiSheet = True
             End If
 
-            If Com05_IniGet(CompanyGlobals.gstrMyPgIniFullPath, Me.Name, "chkPreview", strReadBuf) = 0 And strReadBuf = "0" Then
+            If Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "chkPreview", strReadBuf) = 0 And strReadBuf = "0" Then
                 chkPreview.Checked = False
             Else
                 chkPreview.Checked = True
@@ -80,30 +80,30 @@ Partial Public Class SalesPerformanceForm
         Dim intRtn As Integer = -255
         Try
             If m_Joken.chkKikanSiyo Then
-                Call Com05_IniSet(CompanyGlobals.gstrMyPgIniFullPath, Me.Name, "chkKikanSiyo", "1")
+                Call Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "chkKikanSiyo", "1")
             Else
-                Call Com05_IniSet(CompanyGlobals.gstrMyPgIniFullPath, Me.Name, "chkKikanSiyo", "0")
+                Call Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "chkKikanSiyo", "0")
             End If
 
             If m_Joken.Jogai_0 Then
-                Call Com05_IniSet(CompanyGlobals.gstrMyPgIniFullPath, Me.Name, "Jogai_0", "1")
+                Call Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Jogai_0", "1")
             Else
-                Call Com05_IniSet(CompanyGlobals.gstrMyPgIniFullPath, Me.Name, "Jogai_0", "0")
+                Call Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Jogai_0", "0")
             End If
 
             If m_Joken.KaiSheet Then
-                Call Com05_IniSet(CompanyGlobals.gstrMyPgIniFullPath, Me.Name, "KaiSheet", "1")
+                Call Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "KaiSheet", "1")
             Else
-                Call Com05_IniSet(CompanyGlobals.gstrMyPgIniFullPath, Me.Name, "KaiSheet", "0")
+                Call Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "KaiSheet", "0")
             End If
 
 
             ' Preview is saved from the check box itself, unlike the other options, which come
             ' from m_Joken.
             If chkPreview.Checked Then
-                Call Com05_IniSet(CompanyGlobals.gstrMyPgIniFullPath, Me.Name, "chkPreview", "1")
+                Call Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "chkPreview", "1")
             Else
-                Call Com05_IniSet(CompanyGlobals.gstrMyPgIniFullPath, Me.Name, "chkPreview", "0")
+                Call Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "chkPreview", "0")
             End If
 
             intRtn = 0

@@ -7,7 +7,7 @@ Imports GrapeCity.Win.Editors
 
 
 Partial Public Class SalesPerformanceForm
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 
     Private Enum MyMode
         InitErr

@@ -4,7 +4,7 @@ Imports AdvanceSoftware.VBReport
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class SalesPerformanceForm
-    Inherits MiteRio.BaseReportForm
+    Inherits FRM_COM01_001
 
     'Windows フォーム デザイナーで必要です
     Private components As System.ComponentModel.IContainer

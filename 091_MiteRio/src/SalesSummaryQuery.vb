@@ -1,4 +1,4 @@
-Imports CompanyGlobals
+Imports MiteRio.FK01
 
 ''' <summary>
 ''' Builds and runs the SQL for the sales summary. The result has SYUKEI_CD1/NM1, plus CD2/NM2 for
@@ -228,9 +228,9 @@ Module SalesSummaryQuery
                 Or m_Joken.ReportFormat = TyohyoKind.Toksk _
                 Or m_Joken.ReportFormat = TyohyoKind.TokHin Then
                 ' TokHin joins at M32_TOKSK like Toksk, so it scopes the company on TK as well.
-                sql.AppendLine(" TK.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' ")
+                sql.AppendLine(" TK.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' ")
             ElseIf m_Joken.ReportFormat = TyohyoKind.ProductSummary Then
-                sql.AppendLine(" HN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' ")
+                sql.AppendLine(" HN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' ")
             ElseIf m_Joken.ReportFormat = TyohyoKind.ProductBanner Then
                 Select Case m_Joken.HinBnrSelect
                     Case ProductGroup.HinBnr1
@@ -238,25 +238,25 @@ Module SalesSummaryQuery
                         ' The alias and the digit must agree: HNB1 goes with '1', HNB2 with '2',
                         ' and so on.
                         sql.AppendLine(" HNB1.HIN_BNR_KBN = '1' ")
-                        sql.AppendLine(" AND HNB1.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' ")
+                        sql.AppendLine(" AND HNB1.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' ")
                     Case ProductGroup.HinBnr2
                         sql.AppendLine(" HNB2.HIN_BNR_KBN = '2' ")
-                        sql.AppendLine(" AND HNB2.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' ")
+                        sql.AppendLine(" AND HNB2.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' ")
                     Case ProductGroup.HinBnr3
                         sql.AppendLine(" HNB3.HIN_BNR_KBN = '3' ")
-                        sql.AppendLine(" AND HNB3.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' ")
+                        sql.AppendLine(" AND HNB3.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' ")
                     Case ProductGroup.HinBnr4
                         sql.AppendLine(" HNB4.HIN_BNR_KBN = '4' ")
-                        sql.AppendLine(" AND HNB4.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' ")
+                        sql.AppendLine(" AND HNB4.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' ")
                     Case ProductGroup.HinBnr5
                         sql.AppendLine(" HNB5.HIN_BNR_KBN = '5' ")
-                        sql.AppendLine(" AND HNB5.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' ")
+                        sql.AppendLine(" AND HNB5.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' ")
                     Case ProductGroup.HinBnr6
                         sql.AppendLine(" HNB6.HIN_BNR_KBN = '6' ")
-                        sql.AppendLine(" AND HNB6.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' ")
+                        sql.AppendLine(" AND HNB6.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' ")
                 End Select
             ElseIf m_Joken.ReportFormat = TyohyoKind.Tanto Then
-                sql.AppendLine(" TN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' ")
+                sql.AppendLine(" TN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' ")
             Else
                 '担当品
                 '品分類×品のとき
@@ -292,7 +292,7 @@ Module SalesSummaryQuery
                 '期間計上
                 sql.AppendLine(" H.KEIJO_FL = " & 1 & " AND ")
                 '会社コード
-                sql.AppendLine(" H.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' ")
+                sql.AppendLine(" H.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' ")
             End If
             sql.AppendLine(") AS A ")
             If m_Joken.ReportFormat = TyohyoKind.ProductSummary _
@@ -436,32 +436,32 @@ Module SalesSummaryQuery
             If m_Joken.ReportFormat = TyohyoKind.SequentialSummary _
                 Or m_Joken.ReportFormat = TyohyoKind.Toksk _
                 Or m_Joken.ReportFormat = TyohyoKind.TokHin Then
-                sql.AppendLine(" TK.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' ")
+                sql.AppendLine(" TK.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' ")
             ElseIf m_Joken.ReportFormat = TyohyoKind.ProductSummary Then
-                sql.AppendLine(" HN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' ")
+                sql.AppendLine(" HN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' ")
             ElseIf m_Joken.ReportFormat = TyohyoKind.ProductBanner Then
                 Select Case m_Joken.HinBnrSelect
                     Case ProductGroup.HinBnr1
                         sql.AppendLine(" HNB1.HIN_BNR_KBN = '1' ")
-                        sql.AppendLine(" AND HNB1.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' ")
+                        sql.AppendLine(" AND HNB1.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' ")
                     Case ProductGroup.HinBnr2
                         sql.AppendLine(" HNB2.HIN_BNR_KBN = '2' ")
-                        sql.AppendLine(" AND HNB2.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' ")
+                        sql.AppendLine(" AND HNB2.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' ")
                     Case ProductGroup.HinBnr3
                         sql.AppendLine(" HNB3.HIN_BNR_KBN = '3' ")
-                        sql.AppendLine(" AND HNB3.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' ")
+                        sql.AppendLine(" AND HNB3.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' ")
                     Case ProductGroup.HinBnr4
                         sql.AppendLine(" HNB4.HIN_BNR_KBN = '4' ")
-                        sql.AppendLine(" AND HNB4.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' ")
+                        sql.AppendLine(" AND HNB4.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' ")
                     Case ProductGroup.HinBnr5
                         sql.AppendLine(" HNB5.HIN_BNR_KBN = '5' ")
-                        sql.AppendLine(" AND HNB5.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' ")
+                        sql.AppendLine(" AND HNB5.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' ")
                     Case ProductGroup.HinBnr6
                         sql.AppendLine(" HNB6.HIN_BNR_KBN = '6' ")
-                        sql.AppendLine(" AND HNB6.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' ")
+                        sql.AppendLine(" AND HNB6.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' ")
                 End Select
             ElseIf m_Joken.ReportFormat = TyohyoKind.Tanto Then
-                sql.AppendLine(" TN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' ")
+                sql.AppendLine(" TN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' ")
             Else
                 '担当品
                 '品分類×品のとき
@@ -493,7 +493,7 @@ Module SalesSummaryQuery
                 '期間計上
                 sql.AppendLine(" H.KEIJO_FL = " & 1 & " AND ")
                 '会社コード
-                sql.AppendLine(" H.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' ")
+                sql.AppendLine(" H.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' ")
             End If
             sql.AppendLine(") AS A ")
             If m_Joken.ReportFormat = TyohyoKind.ProductSummary _
@@ -695,10 +695,10 @@ Module SalesSummaryQuery
                 buf = buf & " M32_TOKSK AS TK " & vbCrLf
                 buf = buf & " LEFT JOIN(" & vbCrLf
                 buf = buf & " SELECT H.KAISYA_CD, H.TOKSK_CD, H.JIGYOU_CD, B.DENKU_CD, B.ZEIOFF, B.INSU, B.JUR, B.HIN_CD, H.TAN_CD, B.GEN_ZEIOFF FROM D11_URI_HD AS H " & vbCrLf
-                ' Every join is scoped to CompanyCode in its ON clause. A new join needs the same
+                ' Every join is scoped to gstrKaiCd in its ON clause. A new join needs the same
                 ' KAISYA_CD condition, or rows under other company codes would match on the code
                 ' alone.
-                buf = buf & " LEFT JOIN D12_URI_BD AS B ON B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
+                buf = buf & " LEFT JOIN D12_URI_BD AS B ON B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
                 buf = buf & " WHERE  " & vbCrLf
                 buf = buf & " H.KEIJO_FL = 1 " & vbCrLf
                 ' A bound of exactly eight spaces means no bound. Any other value, including "",
@@ -720,15 +720,15 @@ Module SalesSummaryQuery
                 ' The join key differs by format: BB meets TK on TOKSK_CD here, HN on HIN_CD for
                 ' the product formats, and TN on TAN_CD for Tanto. That key decides which master
                 ' rows the sales fall under.
-                buf = buf & " AND H.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' ) AS BB ON BB.TOKSK_CD = TK.TOKSK_CD" & vbCrLf
-                buf = buf & " LEFT JOIN M52_HIN AS HN ON  HN.HIN_CD = BB.HIN_CD AND HN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & " LEFT JOIN C06_DENKU AS DN ON   DN.DENKU_CD = BB.DENKU_CD AND DN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & " LEFT JOIN M20_JIGYOUSYO AS JI ON  JI.JIGYOU_CD = BB.JIGYOU_CD AND JI.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
+                buf = buf & " AND H.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' ) AS BB ON BB.TOKSK_CD = TK.TOKSK_CD" & vbCrLf
+                buf = buf & " LEFT JOIN M52_HIN AS HN ON  HN.HIN_CD = BB.HIN_CD AND HN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & " LEFT JOIN C06_DENKU AS DN ON   DN.DENKU_CD = BB.DENKU_CD AND DN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & " LEFT JOIN M20_JIGYOUSYO AS JI ON  JI.JIGYOU_CD = BB.JIGYOU_CD AND JI.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
             ElseIf .ReportFormat = TyohyoKind.SequentialSummary Then
                 buf = buf & " M32_TOKSK AS TK " & vbCrLf
                 buf = buf & "LEFT JOIN(" & vbCrLf
                 buf = buf & "SELECT H.KAISYA_CD,H.TOKSK_CD,H.JIGYOU_CD,B.DENKU_CD,B.ZEIOFF,B.INSU,B.JUR,B.HIN_CD,H.TAN_CD,B.GEN_ZEIOFF FROM D11_URI_HD AS H " & vbCrLf
-                buf = buf & " LEFT JOIN D12_URI_BD AS B ON B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
+                buf = buf & " LEFT JOIN D12_URI_BD AS B ON B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
                 buf = buf & " WHERE " & vbCrLf
                 buf = buf & " H.KEIJO_FL = 1 " & vbCrLf
                 If .KikanFr <> "        " Then
@@ -741,18 +741,18 @@ Module SalesSummaryQuery
                 If .JigyouCd <> "" Then
                     buf = buf & " AND H.JIGYOU_CD = '" & QuoteSql(.JigyouCd) & "' " & vbCrLf
                 End If
-                buf = buf & " AND H.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' ) AS BB ON BB.TOKSK_CD = TK.TOKSK_CD" & vbCrLf
-                buf = buf & "LEFT JOIN M52_HIN AS HN ON HN.HIN_CD = BB.HIN_CD AND HN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN C06_DENKU AS DN ON  DN.DENKU_CD = BB.DENKU_CD AND DN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
+                buf = buf & " AND H.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' ) AS BB ON BB.TOKSK_CD = TK.TOKSK_CD" & vbCrLf
+                buf = buf & "LEFT JOIN M52_HIN AS HN ON HN.HIN_CD = BB.HIN_CD AND HN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN C06_DENKU AS DN ON  DN.DENKU_CD = BB.DENKU_CD AND DN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
                 ' TK_SEQ is a second M32_TOKSK row, reached through TK.SEQSK_CD. It supplies the
                 ' name for the SEQSK_CD key that SequentialSummary groups by.
-                buf = buf & "LEFT JOIN M32_TOKSK AS TK_SEQ ON TK_SEQ.TOKSK_CD = TK.SEQSK_CD AND TK_SEQ.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
-                buf = buf & "LEFT JOIN M20_JIGYOUSYO AS JI ON JI.JIGYOU_CD = BB.JIGYOU_CD AND JI.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
+                buf = buf & "LEFT JOIN M32_TOKSK AS TK_SEQ ON TK_SEQ.TOKSK_CD = TK.SEQSK_CD AND TK_SEQ.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
+                buf = buf & "LEFT JOIN M20_JIGYOUSYO AS JI ON JI.JIGYOU_CD = BB.JIGYOU_CD AND JI.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
             ElseIf .ReportFormat = TyohyoKind.ProductSummary Then
                 buf = buf & " M52_HIN AS HN " & vbCrLf
                 buf = buf & "LEFT JOIN(" & vbCrLf
                 buf = buf & "SELECT H.KAISYA_CD,H.TOKSK_CD,H.JIGYOU_CD,B.DENKU_CD,B.ZEIOFF,B.INSU,B.JUR,B.HIN_CD,H.TAN_CD,B.GEN_ZEIOFF FROM D11_URI_HD AS H " & vbCrLf
-                buf = buf & " LEFT JOIN D12_URI_BD AS B ON B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
+                buf = buf & " LEFT JOIN D12_URI_BD AS B ON B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
                 buf = buf & " WHERE " & vbCrLf
                 buf = buf & " H.KEIJO_FL = 1 " & vbCrLf
                 If .KikanFr <> "        " Then
@@ -765,10 +765,10 @@ Module SalesSummaryQuery
                 If .JigyouCd <> "" Then
                     buf = buf & " AND H.JIGYOU_CD = '" & QuoteSql(.JigyouCd) & "' " & vbCrLf
                 End If
-                buf = buf & " AND H.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' ) AS BB ON BB.HIN_CD = HN.HIN_CD" & vbCrLf
-                buf = buf & "LEFT JOIN M32_TOKSK AS TK ON TK.TOKSK_CD = BB.TOKSK_CD AND TK.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN C06_DENKU AS DN ON  DN.DENKU_CD = BB.DENKU_CD AND DN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN M20_JIGYOUSYO AS JI ON JI.JIGYOU_CD = BB.JIGYOU_CD AND JI.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
+                buf = buf & " AND H.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' ) AS BB ON BB.HIN_CD = HN.HIN_CD" & vbCrLf
+                buf = buf & "LEFT JOIN M32_TOKSK AS TK ON TK.TOKSK_CD = BB.TOKSK_CD AND TK.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN C06_DENKU AS DN ON  DN.DENKU_CD = BB.DENKU_CD AND DN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN M20_JIGYOUSYO AS JI ON JI.JIGYOU_CD = BB.JIGYOU_CD AND JI.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
             ElseIf .ReportFormat = TyohyoKind.ProductBanner Then
                 '品分類
                 If m_Joken.HinBnrSelect = ProductGroup.HinBnr1 Then
@@ -777,31 +777,31 @@ Module SalesSummaryQuery
                     ' HNBn to the chosen level.
                     buf = buf & " M51_HIN_BNR AS HNB1 " & vbCrLf
                     buf = buf & "LEFT JOIN M52_HIN AS HN ON  HNB1.HIN_BNR_CD = HN.HIN_BNR_CD1 " & vbCrLf
-                    buf = buf & " AND HN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
+                    buf = buf & " AND HN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
                 ElseIf m_Joken.HinBnrSelect = ProductGroup.HinBnr2 Then
                     buf = buf & " M51_HIN_BNR AS HNB2 " & vbCrLf
                     buf = buf & "LEFT JOIN M52_HIN AS HN ON  HNB2.HIN_BNR_CD = HN.HIN_BNR_CD2  " & vbCrLf
-                    buf = buf & " AND HN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
+                    buf = buf & " AND HN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
                 ElseIf m_Joken.HinBnrSelect = ProductGroup.HinBnr3 Then
                     buf = buf & " M51_HIN_BNR AS HNB3 " & vbCrLf
                     buf = buf & "LEFT JOIN M52_HIN AS HN ON HNB3.HIN_BNR_CD = HN.HIN_BNR_CD3 " & vbCrLf
-                    buf = buf & " AND HN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
+                    buf = buf & " AND HN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
                 ElseIf m_Joken.HinBnrSelect = ProductGroup.HinBnr4 Then
                     buf = buf & " M51_HIN_BNR AS HNB4 " & vbCrLf
                     buf = buf & "LEFT JOIN M52_HIN AS HN ON HNB4.HIN_BNR_CD = HN.HIN_BNR_CD4 " & vbCrLf
-                    buf = buf & " AND HN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
+                    buf = buf & " AND HN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
                 ElseIf m_Joken.HinBnrSelect = ProductGroup.HinBnr5 Then
                     buf = buf & " M51_HIN_BNR AS HNB5 " & vbCrLf
                     buf = buf & "LEFT JOIN M52_HIN AS HN ON HNB5.HIN_BNR_CD = HN.HIN_BNR_CD5 " & vbCrLf
-                    buf = buf & " AND HN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
+                    buf = buf & " AND HN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
                 Else
                     buf = buf & " M51_HIN_BNR AS HNB6 " & vbCrLf
                     buf = buf & "LEFT JOIN M52_HIN AS HN ON HNB6.HIN_BNR_CD = HN.HIN_BNR_CD6 " & vbCrLf
-                    buf = buf & " AND HN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
+                    buf = buf & " AND HN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
                 End If
                 buf = buf & "LEFT JOIN(" & vbCrLf
                 buf = buf & "SELECT H.KAISYA_CD,H.TOKSK_CD,H.JIGYOU_CD,B.DENKU_CD,B.ZEIOFF,B.INSU,B.JUR,B.HIN_CD,H.TAN_CD,B.GEN_ZEIOFF FROM D11_URI_HD AS H " & vbCrLf
-                buf = buf & " LEFT JOIN D12_URI_BD AS B ON B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
+                buf = buf & " LEFT JOIN D12_URI_BD AS B ON B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
                 buf = buf & " WHERE  " & vbCrLf
                 buf = buf & " H.KEIJO_FL = 1 " & vbCrLf
                 '期間
@@ -815,15 +815,15 @@ Module SalesSummaryQuery
                 If .JigyouCd <> "" Then
                     buf = buf & " AND H.JIGYOU_CD = '" & QuoteSql(.JigyouCd) & "' " & vbCrLf
                 End If
-                buf = buf & " AND H.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' ) AS BB ON BB.HIN_CD = HN.HIN_CD" & vbCrLf
-                buf = buf & "LEFT JOIN M32_TOKSK AS TK ON TK.TOKSK_CD = BB.TOKSK_CD AND TK.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN C06_DENKU AS DN ON  DN.DENKU_CD = BB.DENKU_CD AND DN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN M20_JIGYOUSYO AS JI ON JI.JIGYOU_CD = BB.JIGYOU_CD AND JI.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
+                buf = buf & " AND H.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' ) AS BB ON BB.HIN_CD = HN.HIN_CD" & vbCrLf
+                buf = buf & "LEFT JOIN M32_TOKSK AS TK ON TK.TOKSK_CD = BB.TOKSK_CD AND TK.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN C06_DENKU AS DN ON  DN.DENKU_CD = BB.DENKU_CD AND DN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN M20_JIGYOUSYO AS JI ON JI.JIGYOU_CD = BB.JIGYOU_CD AND JI.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
             ElseIf .ReportFormat = TyohyoKind.Tanto Then
                 buf = buf & " M29_TANTO AS TN " & vbCrLf
                 buf = buf & "LEFT JOIN(" & vbCrLf
                 buf = buf & "SELECT H.KAISYA_CD,H.TOKSK_CD,H.JIGYOU_CD,B.DENKU_CD,B.ZEIOFF,B.INSU,B.JUR,B.HIN_CD,H.TAN_CD,B.GEN_ZEIOFF FROM D11_URI_HD AS H " & vbCrLf
-                buf = buf & " LEFT JOIN D12_URI_BD AS B ON B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
+                buf = buf & " LEFT JOIN D12_URI_BD AS B ON B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
                 buf = buf & " WHERE " & vbCrLf
                 buf = buf & " H.KEIJO_FL = 1 " & vbCrLf
                 If .KikanFr <> "        " Then
@@ -836,10 +836,10 @@ Module SalesSummaryQuery
                 If .JigyouCd <> "" Then
                     buf = buf & " AND H.JIGYOU_CD = '" & QuoteSql(.JigyouCd) & "' " & vbCrLf
                 End If
-                buf = buf & " AND H.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' ) AS BB ON BB.TAN_CD = TN.TAN_CD" & vbCrLf
-                buf = buf & "LEFT JOIN M52_HIN AS HN ON HN.HIN_CD = BB.HIN_CD AND HN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN C06_DENKU AS DN ON  DN.DENKU_CD = BB.DENKU_CD AND DN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN M20_JIGYOUSYO AS JI ON JI.JIGYOU_CD = BB.JIGYOU_CD AND JI.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
+                buf = buf & " AND H.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' ) AS BB ON BB.TAN_CD = TN.TAN_CD" & vbCrLf
+                buf = buf & "LEFT JOIN M52_HIN AS HN ON HN.HIN_CD = BB.HIN_CD AND HN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN C06_DENKU AS DN ON  DN.DENKU_CD = BB.DENKU_CD AND DN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN M20_JIGYOUSYO AS JI ON JI.JIGYOU_CD = BB.JIGYOU_CD AND JI.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
             ElseIf .ReportFormat = TyohyoKind.HinBnrHin Then
 
                 ' For the paired formats, the sales header D11_URI_HD is the FROM source, so only
@@ -847,94 +847,94 @@ Module SalesSummaryQuery
                 ' from the outer WHERE in FncSelectTbl_1, and JigyouCd comes from MakeJokenSQL.
                 buf = buf & " D11_URI_HD AS H "
                 'N0097対応 修正開始
-                buf = buf & "LEFT JOIN D12_URI_BD AS BB ON BB.DATA_NO = H.DATA_NO AND BB.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' AND BB.DENKU_CD <> '590' " & vbCrLf
+                buf = buf & "LEFT JOIN D12_URI_BD AS BB ON BB.DATA_NO = H.DATA_NO AND BB.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' AND BB.DENKU_CD <> '590' " & vbCrLf
                 'N0097対応 修正終了
-                buf = buf & "LEFT JOIN M32_TOKSK AS TK ON TK.TOKSK_CD = H.TOKSK_CD AND TK.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN M52_HIN AS HN ON HN.HIN_CD = BB.HIN_CD AND HN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN M29_TANTO AS TN ON TN.TAN_CD = H.TAN_CD AND TN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
-                buf = buf & "LEFT JOIN C06_DENKU AS DN ON  DN.DENKU_CD = BB.DENKU_CD AND DN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN M20_JIGYOUSYO AS JI ON JI.JIGYOU_CD = H.JIGYOU_CD AND JI.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
+                buf = buf & "LEFT JOIN M32_TOKSK AS TK ON TK.TOKSK_CD = H.TOKSK_CD AND TK.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN M52_HIN AS HN ON HN.HIN_CD = BB.HIN_CD AND HN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN M29_TANTO AS TN ON TN.TAN_CD = H.TAN_CD AND TN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
+                buf = buf & "LEFT JOIN C06_DENKU AS DN ON  DN.DENKU_CD = BB.DENKU_CD AND DN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN M20_JIGYOUSYO AS JI ON JI.JIGYOU_CD = H.JIGYOU_CD AND JI.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
                 If m_Joken.HinBnrSelect = ProductGroup.HinBnr1 Then
-                    buf = buf & "LEFT JOIN M51_HIN_BNR AS HNB1 ON HNB1.HIN_BNR_KBN = '1' AND HNB1.HIN_BNR_CD = HN.HIN_BNR_CD1 AND HNB1.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
+                    buf = buf & "LEFT JOIN M51_HIN_BNR AS HNB1 ON HNB1.HIN_BNR_KBN = '1' AND HNB1.HIN_BNR_CD = HN.HIN_BNR_CD1 AND HNB1.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
                 ElseIf m_Joken.HinBnrSelect = ProductGroup.HinBnr2 Then
-                    buf = buf & "LEFT JOIN M51_HIN_BNR AS HNB2 ON HNB2.HIN_BNR_KBN = '2' AND HNB2.HIN_BNR_CD = HN.HIN_BNR_CD2 AND HNB2.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
+                    buf = buf & "LEFT JOIN M51_HIN_BNR AS HNB2 ON HNB2.HIN_BNR_KBN = '2' AND HNB2.HIN_BNR_CD = HN.HIN_BNR_CD2 AND HNB2.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
                 ElseIf m_Joken.HinBnrSelect = ProductGroup.HinBnr3 Then
-                    buf = buf & "LEFT JOIN M51_HIN_BNR AS HNB3 ON HNB3.HIN_BNR_KBN = '3' AND HNB3.HIN_BNR_CD = HN.HIN_BNR_CD3 AND HNB3.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
+                    buf = buf & "LEFT JOIN M51_HIN_BNR AS HNB3 ON HNB3.HIN_BNR_KBN = '3' AND HNB3.HIN_BNR_CD = HN.HIN_BNR_CD3 AND HNB3.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
                 ElseIf m_Joken.HinBnrSelect = ProductGroup.HinBnr4 Then
-                    buf = buf & "LEFT JOIN M51_HIN_BNR AS HNB4 ON HNB4.HIN_BNR_KBN = '4' AND HNB4.HIN_BNR_CD = HN.HIN_BNR_CD4 AND HNB4.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
+                    buf = buf & "LEFT JOIN M51_HIN_BNR AS HNB4 ON HNB4.HIN_BNR_KBN = '4' AND HNB4.HIN_BNR_CD = HN.HIN_BNR_CD4 AND HNB4.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
                 ElseIf m_Joken.HinBnrSelect = ProductGroup.HinBnr5 Then
-                    buf = buf & "LEFT JOIN M51_HIN_BNR AS HNB5 ON HNB5.HIN_BNR_KBN = '5' AND HNB5.HIN_BNR_CD = HN.HIN_BNR_CD5 AND HNB5.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
+                    buf = buf & "LEFT JOIN M51_HIN_BNR AS HNB5 ON HNB5.HIN_BNR_KBN = '5' AND HNB5.HIN_BNR_CD = HN.HIN_BNR_CD5 AND HNB5.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
                 Else
-                    buf = buf & "LEFT JOIN M51_HIN_BNR AS HNB6 ON HNB6.HIN_BNR_KBN = '6' AND HNB6.HIN_BNR_CD = HN.HIN_BNR_CD6 AND HNB6.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
+                    buf = buf & "LEFT JOIN M51_HIN_BNR AS HNB6 ON HNB6.HIN_BNR_KBN = '6' AND HNB6.HIN_BNR_CD = HN.HIN_BNR_CD6 AND HNB6.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
                 End If
 
             ElseIf .ReportFormat = TyohyoKind.TanSeq Then
 
                 buf = buf & " D11_URI_HD AS H "
                 'N0097対応 修正開始
-                buf = buf & "LEFT JOIN D12_URI_BD AS BB ON BB.DATA_NO = H.DATA_NO AND BB.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' AND BB.DENKU_CD <> '590' " & vbCrLf
+                buf = buf & "LEFT JOIN D12_URI_BD AS BB ON BB.DATA_NO = H.DATA_NO AND BB.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' AND BB.DENKU_CD <> '590' " & vbCrLf
                 'N0097対応 修正終了
-                buf = buf & "LEFT JOIN M32_TOKSK AS TK ON TK.TOKSK_CD = H.TOKSK_CD AND TK.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN M52_HIN AS HN ON HN.HIN_CD = BB.HIN_CD AND HN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN C06_DENKU AS DN ON  DN.DENKU_CD = BB.DENKU_CD AND DN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN M29_TANTO AS TN ON TN.TAN_CD = H.TAN_CD AND TN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
-                buf = buf & "LEFT JOIN M20_JIGYOUSYO AS JI ON JI.JIGYOU_CD = H.JIGYOU_CD AND JI.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
-                buf = buf & "LEFT JOIN M32_TOKSK AS TK_SEQ ON TK_SEQ.TOKSK_CD = TK.SEQSK_CD AND TK_SEQ.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
+                buf = buf & "LEFT JOIN M32_TOKSK AS TK ON TK.TOKSK_CD = H.TOKSK_CD AND TK.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN M52_HIN AS HN ON HN.HIN_CD = BB.HIN_CD AND HN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN C06_DENKU AS DN ON  DN.DENKU_CD = BB.DENKU_CD AND DN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN M29_TANTO AS TN ON TN.TAN_CD = H.TAN_CD AND TN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
+                buf = buf & "LEFT JOIN M20_JIGYOUSYO AS JI ON JI.JIGYOU_CD = H.JIGYOU_CD AND JI.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
+                buf = buf & "LEFT JOIN M32_TOKSK AS TK_SEQ ON TK_SEQ.TOKSK_CD = TK.SEQSK_CD AND TK_SEQ.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
             ElseIf .ReportFormat = TyohyoKind.TanToksk Then
 
                 buf = buf & " D11_URI_HD AS H "
                 'N0097対応 修正開始
-                buf = buf & "LEFT JOIN D12_URI_BD AS BB ON BB.DATA_NO = H.DATA_NO AND BB.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' AND BB.DENKU_CD <> '590' " & vbCrLf
+                buf = buf & "LEFT JOIN D12_URI_BD AS BB ON BB.DATA_NO = H.DATA_NO AND BB.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' AND BB.DENKU_CD <> '590' " & vbCrLf
                 'N0097対応 修正終了
-                buf = buf & "LEFT JOIN M32_TOKSK AS TK ON TK.TOKSK_CD = H.TOKSK_CD AND TK.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN M52_HIN AS HN ON HN.HIN_CD = BB.HIN_CD AND HN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN C06_DENKU AS DN ON  DN.DENKU_CD = BB.DENKU_CD AND DN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN M29_TANTO AS TN ON TN.TAN_CD = H.TAN_CD AND TN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
-                buf = buf & "LEFT JOIN M20_JIGYOUSYO AS JI ON JI.JIGYOU_CD = H.JIGYOU_CD AND JI.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
+                buf = buf & "LEFT JOIN M32_TOKSK AS TK ON TK.TOKSK_CD = H.TOKSK_CD AND TK.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN M52_HIN AS HN ON HN.HIN_CD = BB.HIN_CD AND HN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN C06_DENKU AS DN ON  DN.DENKU_CD = BB.DENKU_CD AND DN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN M29_TANTO AS TN ON TN.TAN_CD = H.TAN_CD AND TN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
+                buf = buf & "LEFT JOIN M20_JIGYOUSYO AS JI ON JI.JIGYOU_CD = H.JIGYOU_CD AND JI.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
 
             ElseIf .ReportFormat = TyohyoKind.TanHinBnr Then
                 '担当品分類
                 buf = buf & " D11_URI_HD AS H "
                 'N0097対応 修正開始
-                buf = buf & "LEFT JOIN D12_URI_BD AS BB ON BB.DATA_NO = H.DATA_NO AND BB.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' AND BB.DENKU_CD <> '590' " & vbCrLf
+                buf = buf & "LEFT JOIN D12_URI_BD AS BB ON BB.DATA_NO = H.DATA_NO AND BB.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' AND BB.DENKU_CD <> '590' " & vbCrLf
                 'N0097対応 修正終了
-                buf = buf & "LEFT JOIN M32_TOKSK AS TK ON TK.TOKSK_CD = H.TOKSK_CD AND TK.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN M52_HIN AS HN ON HN.HIN_CD = BB.HIN_CD AND HN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN M29_TANTO AS TN ON TN.TAN_CD = H.TAN_CD AND TN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
-                buf = buf & "LEFT JOIN C06_DENKU AS DN ON  DN.DENKU_CD = BB.DENKU_CD AND DN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN M20_JIGYOUSYO AS JI ON JI.JIGYOU_CD = H.JIGYOU_CD AND JI.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
+                buf = buf & "LEFT JOIN M32_TOKSK AS TK ON TK.TOKSK_CD = H.TOKSK_CD AND TK.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN M52_HIN AS HN ON HN.HIN_CD = BB.HIN_CD AND HN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN M29_TANTO AS TN ON TN.TAN_CD = H.TAN_CD AND TN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
+                buf = buf & "LEFT JOIN C06_DENKU AS DN ON  DN.DENKU_CD = BB.DENKU_CD AND DN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN M20_JIGYOUSYO AS JI ON JI.JIGYOU_CD = H.JIGYOU_CD AND JI.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
                 '品分類
                 If m_Joken.HinBnrSelect = ProductGroup.HinBnr1 Then
-                    buf = buf & "LEFT JOIN M51_HIN_BNR AS HNB1 ON HNB1.HIN_BNR_KBN = '1' AND HNB1.HIN_BNR_CD = HN.HIN_BNR_CD1 AND HNB1.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
+                    buf = buf & "LEFT JOIN M51_HIN_BNR AS HNB1 ON HNB1.HIN_BNR_KBN = '1' AND HNB1.HIN_BNR_CD = HN.HIN_BNR_CD1 AND HNB1.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
                 ElseIf m_Joken.HinBnrSelect = ProductGroup.HinBnr2 Then
-                    buf = buf & "LEFT JOIN M51_HIN_BNR AS HNB2 ON HNB2.HIN_BNR_KBN = '2' AND HNB2.HIN_BNR_CD = HN.HIN_BNR_CD2 AND HNB2.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
+                    buf = buf & "LEFT JOIN M51_HIN_BNR AS HNB2 ON HNB2.HIN_BNR_KBN = '2' AND HNB2.HIN_BNR_CD = HN.HIN_BNR_CD2 AND HNB2.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
                 ElseIf m_Joken.HinBnrSelect = ProductGroup.HinBnr3 Then
-                    buf = buf & "LEFT JOIN M51_HIN_BNR AS HNB3 ON HNB3.HIN_BNR_KBN = '3' AND HNB3.HIN_BNR_CD = HN.HIN_BNR_CD3 AND HNB3.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
+                    buf = buf & "LEFT JOIN M51_HIN_BNR AS HNB3 ON HNB3.HIN_BNR_KBN = '3' AND HNB3.HIN_BNR_CD = HN.HIN_BNR_CD3 AND HNB3.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
                 ElseIf m_Joken.HinBnrSelect = ProductGroup.HinBnr4 Then
-                    buf = buf & "LEFT JOIN M51_HIN_BNR AS HNB4 ON HNB4.HIN_BNR_KBN = '4' AND HNB4.HIN_BNR_CD = HN.HIN_BNR_CD4 AND HNB4.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
+                    buf = buf & "LEFT JOIN M51_HIN_BNR AS HNB4 ON HNB4.HIN_BNR_KBN = '4' AND HNB4.HIN_BNR_CD = HN.HIN_BNR_CD4 AND HNB4.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
                 ElseIf m_Joken.HinBnrSelect = ProductGroup.HinBnr5 Then
-                    buf = buf & "LEFT JOIN M51_HIN_BNR AS HNB5 ON HNB5.HIN_BNR_KBN = '5' AND HNB5.HIN_BNR_CD = HN.HIN_BNR_CD5 AND HNB5.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
+                    buf = buf & "LEFT JOIN M51_HIN_BNR AS HNB5 ON HNB5.HIN_BNR_KBN = '5' AND HNB5.HIN_BNR_CD = HN.HIN_BNR_CD5 AND HNB5.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
                 Else
-                    buf = buf & "LEFT JOIN M51_HIN_BNR AS HNB6 ON HNB6.HIN_BNR_KBN = '6' AND HNB6.HIN_BNR_CD = HN.HIN_BNR_CD6 AND HNB6.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
+                    buf = buf & "LEFT JOIN M51_HIN_BNR AS HNB6 ON HNB6.HIN_BNR_KBN = '6' AND HNB6.HIN_BNR_CD = HN.HIN_BNR_CD6 AND HNB6.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
                 End If
 
             ElseIf .ReportFormat = TyohyoKind.TanHin Then
 
                 buf = buf & " D11_URI_HD AS H "
                 'N0097対応 修正開始
-                buf = buf & "LEFT JOIN D12_URI_BD AS BB ON BB.DATA_NO = H.DATA_NO AND BB.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' AND BB.DENKU_CD <> '590' " & vbCrLf
+                buf = buf & "LEFT JOIN D12_URI_BD AS BB ON BB.DATA_NO = H.DATA_NO AND BB.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' AND BB.DENKU_CD <> '590' " & vbCrLf
                 'N0097対応 修正終了
-                buf = buf & "LEFT JOIN M32_TOKSK AS TK ON TK.TOKSK_CD = H.TOKSK_CD AND TK.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN M52_HIN AS HN ON HN.HIN_CD = BB.HIN_CD AND HN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN C06_DENKU AS DN ON  DN.DENKU_CD = BB.DENKU_CD AND DN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN M29_TANTO AS TN ON TN.TAN_CD = H.TAN_CD AND TN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
-                buf = buf & "LEFT JOIN M20_JIGYOUSYO AS JI ON JI.JIGYOU_CD = H.JIGYOU_CD AND JI.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
+                buf = buf & "LEFT JOIN M32_TOKSK AS TK ON TK.TOKSK_CD = H.TOKSK_CD AND TK.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN M52_HIN AS HN ON HN.HIN_CD = BB.HIN_CD AND HN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN C06_DENKU AS DN ON  DN.DENKU_CD = BB.DENKU_CD AND DN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN M29_TANTO AS TN ON TN.TAN_CD = H.TAN_CD AND TN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
+                buf = buf & "LEFT JOIN M20_JIGYOUSYO AS JI ON JI.JIGYOU_CD = H.JIGYOU_CD AND JI.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
 
             ElseIf .ReportFormat = TyohyoKind.TokHin Then
                 buf = buf & " M32_TOKSK AS TK " & vbCrLf
                 buf = buf & " LEFT JOIN(" & vbCrLf
                 buf = buf & " SELECT H.KAISYA_CD,H.TOKSK_CD,H.JIGYOU_CD,B.DENKU_CD,B.ZEIOFF,B.INSU,B.JUR,B.HIN_CD,H.TAN_CD,B.GEN_ZEIOFF FROM D11_URI_HD AS H " & vbCrLf
-                buf = buf & " LEFT JOIN D12_URI_BD AS B ON B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
+                buf = buf & " LEFT JOIN D12_URI_BD AS B ON B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
                 buf = buf & " WHERE " & vbCrLf
                 buf = buf & " H.KEIJO_FL = 1 " & vbCrLf
                 If .KikanFr <> "        " Then
@@ -947,10 +947,10 @@ Module SalesSummaryQuery
                 If .JigyouCd <> "" Then
                     buf = buf & " AND H.JIGYOU_CD = '" & QuoteSql(.JigyouCd) & "' " & vbCrLf
                 End If
-                buf = buf & " AND H.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' ) AS BB ON BB.TOKSK_CD = TK.TOKSK_CD" & vbCrLf
-                buf = buf & " LEFT JOIN M52_HIN AS HN ON  HN.HIN_CD = BB.HIN_CD AND HN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & " LEFT JOIN C06_DENKU AS DN ON   DN.DENKU_CD = BB.DENKU_CD AND DN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & " LEFT JOIN M20_JIGYOUSYO AS JI ON  JI.JIGYOU_CD = BB.JIGYOU_CD AND JI.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
+                buf = buf & " AND H.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' ) AS BB ON BB.TOKSK_CD = TK.TOKSK_CD" & vbCrLf
+                buf = buf & " LEFT JOIN M52_HIN AS HN ON  HN.HIN_CD = BB.HIN_CD AND HN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & " LEFT JOIN C06_DENKU AS DN ON   DN.DENKU_CD = BB.DENKU_CD AND DN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & " LEFT JOIN M20_JIGYOUSYO AS JI ON  JI.JIGYOU_CD = BB.JIGYOU_CD AND JI.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
             End If
 
             ' A trailing line break is added only when some join text was written, so an unlisted
@@ -982,7 +982,7 @@ Module SalesSummaryQuery
                 buf = buf & " M32_TOKSK AS TK " & vbCrLf
                 buf = buf & " LEFT JOIN(" & vbCrLf
                 buf = buf & " SELECT H.KAISYA_CD,H.TOKSK_CD,H.JIGYOU_CD,B.DENKU_CD,B.ZEIOFF,B.INSU,B.JUR,B.HIN_CD,H.TAN_CD,B.GEN_ZEIOFF FROM D11_URI_HD AS H " & vbCrLf
-                buf = buf & " LEFT JOIN D12_URI_BD AS B ON B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
+                buf = buf & " LEFT JOIN D12_URI_BD AS B ON B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
                 buf = buf & " WHERE " & vbCrLf
                 buf = buf & " H.KEIJO_FL = 1 " & vbCrLf
                 If .KikanFr2 <> "        " Then
@@ -994,15 +994,15 @@ Module SalesSummaryQuery
                 If .JigyouCd <> "" Then
                     buf = buf & " AND H.JIGYOU_CD = '" & QuoteSql(.JigyouCd) & "' " & vbCrLf
                 End If
-                buf = buf & " AND H.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' ) AS BB ON BB.TOKSK_CD = TK.TOKSK_CD" & vbCrLf
-                buf = buf & " LEFT JOIN M52_HIN AS HN ON  HN.HIN_CD = BB.HIN_CD AND HN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN C06_DENKU AS DN ON   DN.DENKU_CD = BB.DENKU_CD AND DN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN M20_JIGYOUSYO AS JI ON  JI.JIGYOU_CD = BB.JIGYOU_CD AND JI.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
+                buf = buf & " AND H.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' ) AS BB ON BB.TOKSK_CD = TK.TOKSK_CD" & vbCrLf
+                buf = buf & " LEFT JOIN M52_HIN AS HN ON  HN.HIN_CD = BB.HIN_CD AND HN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN C06_DENKU AS DN ON   DN.DENKU_CD = BB.DENKU_CD AND DN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN M20_JIGYOUSYO AS JI ON  JI.JIGYOU_CD = BB.JIGYOU_CD AND JI.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
             ElseIf .ReportFormat = TyohyoKind.SequentialSummary Then
                 buf = buf & " M32_TOKSK AS TK " & vbCrLf
                 buf = buf & "LEFT JOIN(" & vbCrLf
                 buf = buf & "SELECT H.KAISYA_CD,H.TOKSK_CD,H.JIGYOU_CD,B.DENKU_CD,B.ZEIOFF,B.INSU,B.JUR,B.HIN_CD,H.TAN_CD,B.GEN_ZEIOFF FROM D11_URI_HD AS H " & vbCrLf
-                buf = buf & " LEFT JOIN D12_URI_BD AS B ON B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
+                buf = buf & " LEFT JOIN D12_URI_BD AS B ON B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
                 buf = buf & " WHERE " & vbCrLf
                 buf = buf & " H.KEIJO_FL = 1 " & vbCrLf
                 If .KikanFr2 <> "        " Then
@@ -1014,16 +1014,16 @@ Module SalesSummaryQuery
                 If .JigyouCd <> "" Then
                     buf = buf & " AND H.JIGYOU_CD = '" & QuoteSql(.JigyouCd) & "' " & vbCrLf
                 End If
-                buf = buf & " AND H.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' ) AS BB ON BB.TOKSK_CD = TK.TOKSK_CD" & vbCrLf
-                buf = buf & "LEFT JOIN M52_HIN AS HN ON HN.HIN_CD = BB.HIN_CD AND HN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN C06_DENKU AS DN ON  DN.DENKU_CD = BB.DENKU_CD AND DN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN M32_TOKSK AS TK_SEQ ON TK_SEQ.TOKSK_CD = TK.SEQSK_CD AND TK_SEQ.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
-                buf = buf & "LEFT JOIN M20_JIGYOUSYO AS JI ON JI.JIGYOU_CD = BB.JIGYOU_CD AND JI.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
+                buf = buf & " AND H.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' ) AS BB ON BB.TOKSK_CD = TK.TOKSK_CD" & vbCrLf
+                buf = buf & "LEFT JOIN M52_HIN AS HN ON HN.HIN_CD = BB.HIN_CD AND HN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN C06_DENKU AS DN ON  DN.DENKU_CD = BB.DENKU_CD AND DN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN M32_TOKSK AS TK_SEQ ON TK_SEQ.TOKSK_CD = TK.SEQSK_CD AND TK_SEQ.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
+                buf = buf & "LEFT JOIN M20_JIGYOUSYO AS JI ON JI.JIGYOU_CD = BB.JIGYOU_CD AND JI.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
             ElseIf .ReportFormat = TyohyoKind.ProductSummary Then
                 buf = buf & " M52_HIN AS HN " & vbCrLf
                 buf = buf & "LEFT JOIN(" & vbCrLf
                 buf = buf & "SELECT H.KAISYA_CD,H.TOKSK_CD,H.JIGYOU_CD,B.DENKU_CD,B.ZEIOFF,B.INSU,B.JUR,B.HIN_CD,H.TAN_CD,B.GEN_ZEIOFF FROM D11_URI_HD AS H " & vbCrLf
-                buf = buf & " LEFT JOIN D12_URI_BD AS B ON B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
+                buf = buf & " LEFT JOIN D12_URI_BD AS B ON B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
                 buf = buf & " WHERE " & vbCrLf
                 buf = buf & " H.KEIJO_FL = 1 " & vbCrLf
                 If .KikanFr2 <> "        " Then
@@ -1035,33 +1035,33 @@ Module SalesSummaryQuery
                 If .JigyouCd <> "" Then
                     buf = buf & " AND H.JIGYOU_CD = '" & QuoteSql(.JigyouCd) & "' " & vbCrLf
                 End If
-                buf = buf & " AND H.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' ) AS BB ON BB.HIN_CD = HN.HIN_CD" & vbCrLf
-                buf = buf & "LEFT JOIN M32_TOKSK AS TK ON TK.TOKSK_CD = BB.TOKSK_CD AND TK.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN C06_DENKU AS DN ON  DN.DENKU_CD = BB.DENKU_CD AND DN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN M20_JIGYOUSYO AS JI ON JI.JIGYOU_CD = BB.JIGYOU_CD AND JI.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
+                buf = buf & " AND H.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' ) AS BB ON BB.HIN_CD = HN.HIN_CD" & vbCrLf
+                buf = buf & "LEFT JOIN M32_TOKSK AS TK ON TK.TOKSK_CD = BB.TOKSK_CD AND TK.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN C06_DENKU AS DN ON  DN.DENKU_CD = BB.DENKU_CD AND DN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN M20_JIGYOUSYO AS JI ON JI.JIGYOU_CD = BB.JIGYOU_CD AND JI.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
             ElseIf .ReportFormat = TyohyoKind.ProductBanner Then
                 If m_Joken.HinBnrSelect = ProductGroup.HinBnr1 Then
                     buf = buf & " M51_HIN_BNR AS HNB1 " & vbCrLf
-                    buf = buf & "LEFT JOIN M52_HIN AS HN ON HNB1.HIN_BNR_CD = HN.HIN_BNR_CD1 AND HN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
+                    buf = buf & "LEFT JOIN M52_HIN AS HN ON HNB1.HIN_BNR_CD = HN.HIN_BNR_CD1 AND HN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
                 ElseIf m_Joken.HinBnrSelect = ProductGroup.HinBnr2 Then
                     buf = buf & " M51_HIN_BNR AS HNB2 " & vbCrLf
-                    buf = buf & "LEFT JOIN M52_HIN AS HN ON HNB2.HIN_BNR_CD = HN.HIN_BNR_CD2 AND HN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
+                    buf = buf & "LEFT JOIN M52_HIN AS HN ON HNB2.HIN_BNR_CD = HN.HIN_BNR_CD2 AND HN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
                 ElseIf m_Joken.HinBnrSelect = ProductGroup.HinBnr3 Then
                     buf = buf & " M51_HIN_BNR AS HNB3 " & vbCrLf
-                    buf = buf & "LEFT JOIN M52_HIN AS HN ON HNB3.HIN_BNR_CD = HN.HIN_BNR_CD3 AND HN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
+                    buf = buf & "LEFT JOIN M52_HIN AS HN ON HNB3.HIN_BNR_CD = HN.HIN_BNR_CD3 AND HN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
                 ElseIf m_Joken.HinBnrSelect = ProductGroup.HinBnr4 Then
                     buf = buf & " M51_HIN_BNR AS HNB4 " & vbCrLf
-                    buf = buf & "LEFT JOIN M52_HIN AS HN ON HNB4.HIN_BNR_CD = HN.HIN_BNR_CD4 AND HN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
+                    buf = buf & "LEFT JOIN M52_HIN AS HN ON HNB4.HIN_BNR_CD = HN.HIN_BNR_CD4 AND HN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
                 ElseIf m_Joken.HinBnrSelect = ProductGroup.HinBnr5 Then
                     buf = buf & " M51_HIN_BNR AS HNB5 " & vbCrLf
-                    buf = buf & "LEFT JOIN M52_HIN AS HN ON HNB5.HIN_BNR_CD = HN.HIN_BNR_CD5 AND HN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
+                    buf = buf & "LEFT JOIN M52_HIN AS HN ON HNB5.HIN_BNR_CD = HN.HIN_BNR_CD5 AND HN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
                 Else
                     buf = buf & " M51_HIN_BNR AS HNB6 " & vbCrLf
-                    buf = buf & "LEFT JOIN M52_HIN AS HN ON HNB6.HIN_BNR_CD = HN.HIN_BNR_CD6 AND HN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
+                    buf = buf & "LEFT JOIN M52_HIN AS HN ON HNB6.HIN_BNR_CD = HN.HIN_BNR_CD6 AND HN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
                 End If
                 buf = buf & "LEFT JOIN(" & vbCrLf
                 buf = buf & "SELECT H.KAISYA_CD,H.TOKSK_CD,H.JIGYOU_CD,B.DENKU_CD,B.ZEIOFF,B.INSU,B.JUR,B.HIN_CD,H.TAN_CD,B.GEN_ZEIOFF FROM D11_URI_HD AS H " & vbCrLf
-                buf = buf & " LEFT JOIN D12_URI_BD AS B ON B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
+                buf = buf & " LEFT JOIN D12_URI_BD AS B ON B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
                 buf = buf & " WHERE " & vbCrLf
                 buf = buf & " H.KEIJO_FL = 1 " & vbCrLf
                 If .KikanFr2 <> "        " Then
@@ -1073,15 +1073,15 @@ Module SalesSummaryQuery
                 If .JigyouCd <> "" Then
                     buf = buf & " AND H.JIGYOU_CD = '" & QuoteSql(.JigyouCd) & "' " & vbCrLf
                 End If
-                buf = buf & " AND H.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' ) AS BB ON BB.HIN_CD = HN.HIN_CD" & vbCrLf
-                buf = buf & "LEFT JOIN M32_TOKSK AS TK ON TK.TOKSK_CD = BB.TOKSK_CD AND TK.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN C06_DENKU AS DN ON  DN.DENKU_CD = BB.DENKU_CD AND DN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN M20_JIGYOUSYO AS JI ON JI.JIGYOU_CD = BB.JIGYOU_CD AND JI.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
+                buf = buf & " AND H.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' ) AS BB ON BB.HIN_CD = HN.HIN_CD" & vbCrLf
+                buf = buf & "LEFT JOIN M32_TOKSK AS TK ON TK.TOKSK_CD = BB.TOKSK_CD AND TK.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN C06_DENKU AS DN ON  DN.DENKU_CD = BB.DENKU_CD AND DN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN M20_JIGYOUSYO AS JI ON JI.JIGYOU_CD = BB.JIGYOU_CD AND JI.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
             ElseIf .ReportFormat = TyohyoKind.Tanto Then
                 buf = buf & " M29_TANTO AS TN " & vbCrLf
                 buf = buf & "LEFT JOIN(" & vbCrLf
                 buf = buf & "SELECT H.KAISYA_CD,H.TOKSK_CD,H.JIGYOU_CD,B.DENKU_CD,B.ZEIOFF,B.INSU,B.JUR,B.HIN_CD,H.TAN_CD,B.GEN_ZEIOFF FROM D11_URI_HD AS H " & vbCrLf
-                buf = buf & " LEFT JOIN D12_URI_BD AS B ON B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
+                buf = buf & " LEFT JOIN D12_URI_BD AS B ON B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
                 buf = buf & " WHERE " & vbCrLf
                 buf = buf & " H.KEIJO_FL = 1 " & vbCrLf
                 If .KikanFr2 <> "        " Then
@@ -1093,95 +1093,95 @@ Module SalesSummaryQuery
                 If .JigyouCd <> "" Then
                     buf = buf & " AND H.JIGYOU_CD = '" & QuoteSql(.JigyouCd) & "' " & vbCrLf
                 End If
-                buf = buf & " AND H.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' ) AS BB ON BB.TAN_CD = TN.TAN_CD" & vbCrLf
-                buf = buf & "LEFT JOIN M52_HIN AS HN ON HN.HIN_CD = BB.HIN_CD AND HN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN C06_DENKU AS DN ON  DN.DENKU_CD = BB.DENKU_CD AND DN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN M20_JIGYOUSYO AS JI ON JI.JIGYOU_CD = BB.JIGYOU_CD AND JI.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
+                buf = buf & " AND H.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' ) AS BB ON BB.TAN_CD = TN.TAN_CD" & vbCrLf
+                buf = buf & "LEFT JOIN M52_HIN AS HN ON HN.HIN_CD = BB.HIN_CD AND HN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN C06_DENKU AS DN ON  DN.DENKU_CD = BB.DENKU_CD AND DN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN M20_JIGYOUSYO AS JI ON JI.JIGYOU_CD = BB.JIGYOU_CD AND JI.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
             ElseIf .ReportFormat = TyohyoKind.HinBnrHin Then
 
                 buf = buf & " D11_URI_HD AS H "
-                buf = buf & "LEFT JOIN D12_URI_BD AS BB ON BB.DATA_NO = H.DATA_NO AND BB.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN M32_TOKSK AS TK ON TK.TOKSK_CD = H.TOKSK_CD AND TK.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN M52_HIN AS HN ON HN.HIN_CD = BB.HIN_CD AND HN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN M29_TANTO AS TN ON TN.TAN_CD = H.TAN_CD AND TN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
-                buf = buf & "LEFT JOIN C06_DENKU AS DN ON  DN.DENKU_CD = BB.DENKU_CD AND DN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN M20_JIGYOUSYO AS JI ON JI.JIGYOU_CD = H.JIGYOU_CD AND JI.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
+                buf = buf & "LEFT JOIN D12_URI_BD AS BB ON BB.DATA_NO = H.DATA_NO AND BB.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN M32_TOKSK AS TK ON TK.TOKSK_CD = H.TOKSK_CD AND TK.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN M52_HIN AS HN ON HN.HIN_CD = BB.HIN_CD AND HN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN M29_TANTO AS TN ON TN.TAN_CD = H.TAN_CD AND TN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
+                buf = buf & "LEFT JOIN C06_DENKU AS DN ON  DN.DENKU_CD = BB.DENKU_CD AND DN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN M20_JIGYOUSYO AS JI ON JI.JIGYOU_CD = H.JIGYOU_CD AND JI.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
                 '品分類
                 If m_Joken.HinBnrSelect = ProductGroup.HinBnr1 Then
-                    buf = buf & "LEFT JOIN M51_HIN_BNR AS HNB1 ON HNB1.HIN_BNR_KBN = '1' AND HNB1.HIN_BNR_CD = HN.HIN_BNR_CD1 AND HNB1.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
+                    buf = buf & "LEFT JOIN M51_HIN_BNR AS HNB1 ON HNB1.HIN_BNR_KBN = '1' AND HNB1.HIN_BNR_CD = HN.HIN_BNR_CD1 AND HNB1.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
                 ElseIf m_Joken.HinBnrSelect = ProductGroup.HinBnr2 Then
-                    buf = buf & "LEFT JOIN M51_HIN_BNR AS HNB2 ON HNB2.HIN_BNR_KBN = '2' AND HNB2.HIN_BNR_CD = HN.HIN_BNR_CD2 AND HNB2.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
+                    buf = buf & "LEFT JOIN M51_HIN_BNR AS HNB2 ON HNB2.HIN_BNR_KBN = '2' AND HNB2.HIN_BNR_CD = HN.HIN_BNR_CD2 AND HNB2.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
                 ElseIf m_Joken.HinBnrSelect = ProductGroup.HinBnr3 Then
-                    buf = buf & "LEFT JOIN M51_HIN_BNR AS HNB3 ON HNB3.HIN_BNR_KBN = '3' AND HNB3.HIN_BNR_CD = HN.HIN_BNR_CD3 AND HNB3.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
+                    buf = buf & "LEFT JOIN M51_HIN_BNR AS HNB3 ON HNB3.HIN_BNR_KBN = '3' AND HNB3.HIN_BNR_CD = HN.HIN_BNR_CD3 AND HNB3.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
                 ElseIf m_Joken.HinBnrSelect = ProductGroup.HinBnr4 Then
-                    buf = buf & "LEFT JOIN M51_HIN_BNR AS HNB4 ON HNB4.HIN_BNR_KBN = '4' AND HNB4.HIN_BNR_CD = HN.HIN_BNR_CD4 AND HNB4.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
+                    buf = buf & "LEFT JOIN M51_HIN_BNR AS HNB4 ON HNB4.HIN_BNR_KBN = '4' AND HNB4.HIN_BNR_CD = HN.HIN_BNR_CD4 AND HNB4.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
                 ElseIf m_Joken.HinBnrSelect = ProductGroup.HinBnr5 Then
-                    buf = buf & "LEFT JOIN M51_HIN_BNR AS HNB5 ON HNB5.HIN_BNR_KBN = '5' AND HNB5.HIN_BNR_CD = HN.HIN_BNR_CD5 AND HNB5.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
+                    buf = buf & "LEFT JOIN M51_HIN_BNR AS HNB5 ON HNB5.HIN_BNR_KBN = '5' AND HNB5.HIN_BNR_CD = HN.HIN_BNR_CD5 AND HNB5.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
                 Else
-                    buf = buf & "LEFT JOIN M51_HIN_BNR AS HNB6 ON HNB6.HIN_BNR_KBN = '6' AND HNB6.HIN_BNR_CD = HN.HIN_BNR_CD6 AND HNB6.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
+                    buf = buf & "LEFT JOIN M51_HIN_BNR AS HNB6 ON HNB6.HIN_BNR_KBN = '6' AND HNB6.HIN_BNR_CD = HN.HIN_BNR_CD6 AND HNB6.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
                 End If
 
             ElseIf .ReportFormat = TyohyoKind.TanSeq Then
 
                 buf = buf & " D11_URI_HD AS H "
-                buf = buf & "LEFT JOIN D12_URI_BD AS BB ON BB.DATA_NO = H.DATA_NO AND BB.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN M32_TOKSK AS TK ON TK.TOKSK_CD = H.TOKSK_CD AND TK.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN M52_HIN AS HN ON HN.HIN_CD = BB.HIN_CD AND HN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN C06_DENKU AS DN ON  DN.DENKU_CD = BB.DENKU_CD AND DN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN M29_TANTO AS TN ON TN.TAN_CD = H.TAN_CD AND TN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
-                buf = buf & "LEFT JOIN M20_JIGYOUSYO AS JI ON JI.JIGYOU_CD = H.JIGYOU_CD AND JI.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
-                buf = buf & "LEFT JOIN M32_TOKSK AS TK_SEQ ON TK_SEQ.TOKSK_CD = TK.SEQSK_CD AND TK_SEQ.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
+                buf = buf & "LEFT JOIN D12_URI_BD AS BB ON BB.DATA_NO = H.DATA_NO AND BB.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN M32_TOKSK AS TK ON TK.TOKSK_CD = H.TOKSK_CD AND TK.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN M52_HIN AS HN ON HN.HIN_CD = BB.HIN_CD AND HN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN C06_DENKU AS DN ON  DN.DENKU_CD = BB.DENKU_CD AND DN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN M29_TANTO AS TN ON TN.TAN_CD = H.TAN_CD AND TN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
+                buf = buf & "LEFT JOIN M20_JIGYOUSYO AS JI ON JI.JIGYOU_CD = H.JIGYOU_CD AND JI.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
+                buf = buf & "LEFT JOIN M32_TOKSK AS TK_SEQ ON TK_SEQ.TOKSK_CD = TK.SEQSK_CD AND TK_SEQ.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
 
             ElseIf .ReportFormat = TyohyoKind.TanToksk Then
 
                 buf = buf & " D11_URI_HD AS H "
-                buf = buf & "LEFT JOIN D12_URI_BD AS BB ON BB.DATA_NO = H.DATA_NO AND BB.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN M32_TOKSK AS TK ON TK.TOKSK_CD = H.TOKSK_CD AND TK.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN M52_HIN AS HN ON HN.HIN_CD = BB.HIN_CD AND HN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN C06_DENKU AS DN ON  DN.DENKU_CD = BB.DENKU_CD AND DN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN M29_TANTO AS TN ON TN.TAN_CD = H.TAN_CD AND TN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
-                buf = buf & "LEFT JOIN M20_JIGYOUSYO AS JI ON JI.JIGYOU_CD = H.JIGYOU_CD AND JI.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
+                buf = buf & "LEFT JOIN D12_URI_BD AS BB ON BB.DATA_NO = H.DATA_NO AND BB.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN M32_TOKSK AS TK ON TK.TOKSK_CD = H.TOKSK_CD AND TK.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN M52_HIN AS HN ON HN.HIN_CD = BB.HIN_CD AND HN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN C06_DENKU AS DN ON  DN.DENKU_CD = BB.DENKU_CD AND DN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN M29_TANTO AS TN ON TN.TAN_CD = H.TAN_CD AND TN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
+                buf = buf & "LEFT JOIN M20_JIGYOUSYO AS JI ON JI.JIGYOU_CD = H.JIGYOU_CD AND JI.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
 
             ElseIf .ReportFormat = TyohyoKind.TanHinBnr Then
                 '担当品分類
                 buf = buf & " D11_URI_HD AS H "
-                buf = buf & "LEFT JOIN D12_URI_BD AS BB ON BB.DATA_NO = H.DATA_NO AND BB.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN M32_TOKSK AS TK ON TK.TOKSK_CD = H.TOKSK_CD AND TK.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN M52_HIN AS HN ON HN.HIN_CD = BB.HIN_CD AND HN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN M29_TANTO AS TN ON TN.TAN_CD = H.TAN_CD AND TN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
-                buf = buf & "LEFT JOIN C06_DENKU AS DN ON  DN.DENKU_CD = BB.DENKU_CD AND DN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN M20_JIGYOUSYO AS JI ON JI.JIGYOU_CD = H.JIGYOU_CD AND JI.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
+                buf = buf & "LEFT JOIN D12_URI_BD AS BB ON BB.DATA_NO = H.DATA_NO AND BB.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN M32_TOKSK AS TK ON TK.TOKSK_CD = H.TOKSK_CD AND TK.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN M52_HIN AS HN ON HN.HIN_CD = BB.HIN_CD AND HN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN M29_TANTO AS TN ON TN.TAN_CD = H.TAN_CD AND TN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
+                buf = buf & "LEFT JOIN C06_DENKU AS DN ON  DN.DENKU_CD = BB.DENKU_CD AND DN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN M20_JIGYOUSYO AS JI ON JI.JIGYOU_CD = H.JIGYOU_CD AND JI.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
 
                 '品分類
                 If m_Joken.HinBnrSelect = ProductGroup.HinBnr1 Then
-                    buf = buf & "LEFT JOIN M51_HIN_BNR AS HNB1 ON HNB1.HIN_BNR_KBN = '1' AND HNB1.HIN_BNR_CD = HN.HIN_BNR_CD1 AND HNB1.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
+                    buf = buf & "LEFT JOIN M51_HIN_BNR AS HNB1 ON HNB1.HIN_BNR_KBN = '1' AND HNB1.HIN_BNR_CD = HN.HIN_BNR_CD1 AND HNB1.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
                 ElseIf m_Joken.HinBnrSelect = ProductGroup.HinBnr2 Then
-                    buf = buf & "LEFT JOIN M51_HIN_BNR AS HNB2 ON HNB2.HIN_BNR_KBN = '2' AND HNB2.HIN_BNR_CD = HN.HIN_BNR_CD2 AND HNB2.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
+                    buf = buf & "LEFT JOIN M51_HIN_BNR AS HNB2 ON HNB2.HIN_BNR_KBN = '2' AND HNB2.HIN_BNR_CD = HN.HIN_BNR_CD2 AND HNB2.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
                 ElseIf m_Joken.HinBnrSelect = ProductGroup.HinBnr3 Then
-                    buf = buf & "LEFT JOIN M51_HIN_BNR AS HNB3 ON HNB3.HIN_BNR_KBN = '3' AND HNB3.HIN_BNR_CD = HN.HIN_BNR_CD3 AND HNB3.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
+                    buf = buf & "LEFT JOIN M51_HIN_BNR AS HNB3 ON HNB3.HIN_BNR_KBN = '3' AND HNB3.HIN_BNR_CD = HN.HIN_BNR_CD3 AND HNB3.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
                 ElseIf m_Joken.HinBnrSelect = ProductGroup.HinBnr4 Then
-                    buf = buf & "LEFT JOIN M51_HIN_BNR AS HNB4 ON HNB4.HIN_BNR_KBN = '4' AND HNB4.HIN_BNR_CD = HN.HIN_BNR_CD4 AND HNB4.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
+                    buf = buf & "LEFT JOIN M51_HIN_BNR AS HNB4 ON HNB4.HIN_BNR_KBN = '4' AND HNB4.HIN_BNR_CD = HN.HIN_BNR_CD4 AND HNB4.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
                 ElseIf m_Joken.HinBnrSelect = ProductGroup.HinBnr5 Then
-                    buf = buf & "LEFT JOIN M51_HIN_BNR AS HNB5 ON HNB5.HIN_BNR_KBN = '5' AND HNB5.HIN_BNR_CD = HN.HIN_BNR_CD5 AND HNB5.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
+                    buf = buf & "LEFT JOIN M51_HIN_BNR AS HNB5 ON HNB5.HIN_BNR_KBN = '5' AND HNB5.HIN_BNR_CD = HN.HIN_BNR_CD5 AND HNB5.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
                 Else
-                    buf = buf & "LEFT JOIN M51_HIN_BNR AS HNB6 ON HNB6.HIN_BNR_KBN = '6' AND HNB6.HIN_BNR_CD = HN.HIN_BNR_CD6 AND HNB6.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
+                    buf = buf & "LEFT JOIN M51_HIN_BNR AS HNB6 ON HNB6.HIN_BNR_KBN = '6' AND HNB6.HIN_BNR_CD = HN.HIN_BNR_CD6 AND HNB6.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
                 End If
 
             ElseIf .ReportFormat = TyohyoKind.TanHin Then
 
                 buf = buf & " D11_URI_HD AS H "
-                buf = buf & "LEFT JOIN D12_URI_BD AS BB ON BB.DATA_NO = H.DATA_NO AND BB.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN M32_TOKSK AS TK ON TK.TOKSK_CD = H.TOKSK_CD AND TK.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN M52_HIN AS HN ON HN.HIN_CD = BB.HIN_CD AND HN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN C06_DENKU AS DN ON  DN.DENKU_CD = BB.DENKU_CD AND DN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN M29_TANTO AS TN ON TN.TAN_CD = H.TAN_CD AND TN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
-                buf = buf & "LEFT JOIN M20_JIGYOUSYO AS JI ON JI.JIGYOU_CD = H.JIGYOU_CD AND JI.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' "
+                buf = buf & "LEFT JOIN D12_URI_BD AS BB ON BB.DATA_NO = H.DATA_NO AND BB.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN M32_TOKSK AS TK ON TK.TOKSK_CD = H.TOKSK_CD AND TK.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN M52_HIN AS HN ON HN.HIN_CD = BB.HIN_CD AND HN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN C06_DENKU AS DN ON  DN.DENKU_CD = BB.DENKU_CD AND DN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN M29_TANTO AS TN ON TN.TAN_CD = H.TAN_CD AND TN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
+                buf = buf & "LEFT JOIN M20_JIGYOUSYO AS JI ON JI.JIGYOU_CD = H.JIGYOU_CD AND JI.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
 
             ElseIf .ReportFormat = TyohyoKind.TokHin Then
                 buf = buf & " M32_TOKSK AS TK " & vbCrLf
                 buf = buf & " LEFT JOIN(" & vbCrLf
                 buf = buf & " SELECT H.KAISYA_CD,H.TOKSK_CD,H.JIGYOU_CD,B.DENKU_CD,B.ZEIOFF,B.INSU,B.JUR,B.HIN_CD,H.TAN_CD,B.GEN_ZEIOFF FROM D11_URI_HD AS H " & vbCrLf
-                buf = buf & " LEFT JOIN D12_URI_BD AS B ON B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
+                buf = buf & " LEFT JOIN D12_URI_BD AS B ON B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
                 buf = buf & " WHERE " & vbCrLf
                 buf = buf & " H.KEIJO_FL = 1 " & vbCrLf
                 If .KikanFr2 <> "        " Then
@@ -1193,10 +1193,10 @@ Module SalesSummaryQuery
                 If .JigyouCd <> "" Then
                     buf = buf & " AND H.JIGYOU_CD = '" & QuoteSql(.JigyouCd) & "' " & vbCrLf
                 End If
-                buf = buf & " AND H.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' ) AS BB ON BB.TOKSK_CD = TK.TOKSK_CD" & vbCrLf
-                buf = buf & " LEFT JOIN M52_HIN AS HN ON  HN.HIN_CD = BB.HIN_CD AND HN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN C06_DENKU AS DN ON   DN.DENKU_CD = BB.DENKU_CD AND DN.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
-                buf = buf & "LEFT JOIN M20_JIGYOUSYO AS JI ON  JI.JIGYOU_CD = BB.JIGYOU_CD AND JI.KAISYA_CD = '" & QuoteSql(CompanyCode) & "' " & vbCrLf
+                buf = buf & " AND H.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' ) AS BB ON BB.TOKSK_CD = TK.TOKSK_CD" & vbCrLf
+                buf = buf & " LEFT JOIN M52_HIN AS HN ON  HN.HIN_CD = BB.HIN_CD AND HN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN C06_DENKU AS DN ON   DN.DENKU_CD = BB.DENKU_CD AND DN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN M20_JIGYOUSYO AS JI ON  JI.JIGYOU_CD = BB.JIGYOU_CD AND JI.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
             End If
 
             If buf <> "" Then

@@ -662,6 +662,8 @@ public sealed class Translator
                         var b = parts[1];
                         if (b.Count == 1 && b[0].Kind == TK.Str && kind == 'n' && string.IsNullOrWhiteSpace(b[0].Text)) parts[1] = new List<Node> { Node.Num("0") };
                         else if (b.Count == 1 && b[0].Kind == TK.Num && kind == 's') parts[1] = new List<Node> { Node.Str(b[0].Text) };
+                        // '' for a datetime column is 1900-01-01 in SQL Server
+                        else if (b.Count == 1 && b[0].Kind == TK.Str && kind == 'd' && string.IsNullOrWhiteSpace(b[0].Text)) parts[1] = new List<Node> { Node.Str("1900-01-01") };
                     }
                     o.Add(Node.Word("COALESCE"));
                     o.Add(Node.Group(RewriteSeq(Join(parts))));

@@ -14,6 +14,11 @@ Public Class ProgramStartTests
     <InlineData("DR63")>
     <InlineData("DL65")>
     <InlineData("M50")>
+    <InlineData("DL03")>
+    <InlineData("DL31")>
+    <InlineData("DL61")>
+    <InlineData("DR65")>
+    <InlineData("M80")>
     Public Sub Program_starts_from_the_menu_and_shows_its_main_form(ByVal PI_PgId As String)
         Using runner As New ProgramRunner(PI_PgId)
             Dim handle As IntPtr = runner.Start()
