@@ -51,7 +51,7 @@ Public Class FRM_FK12_001
             Next
         End If
         If txtFileNm.Text = "" Then
-            txtFileNm.Text = System.IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), Me.Text.Replace(" ", "_") & ".xlsx")
+            txtFileNm.Text = System.IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), FK12.gstrFK12_OwnerJpnName & ".xlsx")
         End If
     End Sub
 

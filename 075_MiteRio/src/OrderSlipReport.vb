@@ -429,9 +429,9 @@ Module OrderSlipReport
             SQL.AppendLine(" LEFT JOIN C06_DENKU AS DN ON DN.DENKU_CD = B.DENKU_CD AND DN.KAISYA_CD = '" & gstrKaiCd & "' ")
             ' Joined on the company code alone, so the own-company fields repeat on every line.
             SQL.AppendLine(" LEFT JOIN M02_KAISYA AS KA ON KA.KAISYA_CD = '" & gstrKaiCd & "' ")
-            ' Tax rows are limited to the enmZeibun.Uri division, so each line's tax code matches
+            ' Tax rows are limited to the genmZeibun.Uri division, so each line's tax code matches
             ' one row of that division.
-            SQL.AppendLine(" LEFT JOIN M01_KAZEI_HD AS ZE ON ZE.KAZEI = B.KAZEI_CD AND ZE.ZEIBUN = " & enmZeibun.Uri & " ")
+            SQL.AppendLine(" LEFT JOIN M01_KAZEI_HD AS ZE ON ZE.KAZEI = B.KAZEI_CD AND ZE.ZEIBUN = " & genmZeibun.Uri & " ")
 
             SQL.AppendLine("WHERE ")
             Dim sqlDT As String = ""

@@ -14,7 +14,7 @@ Imports Microsoft.WindowsAzure.Storage.Table
 
 Partial Public Class DeliveryDocumentForm
 
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
 #Region "定数設定"
 
@@ -127,7 +127,7 @@ Partial Public Class DeliveryDocumentForm
             FK04_GetComboSelectIndex(BusinessCombo, m_Joken.JigyouCd, True, -1, 0)
 
             'WR連携関連
-            If gunyWEB_REPORT_OPTION = AppDefinitions.genmWebReportOption.Ari Then
+            If gunyWEB_REPORT_OPTION = FKDef.genmWebReportOption.Ari Then
                 chkWRRenkei.Visible = True
                 chkWRRenkei.Enabled = True
                 chkWRRenkei.Checked = False
@@ -207,7 +207,7 @@ Partial Public Class DeliveryDocumentForm
                     Call btnSearch_Click(Nothing, Nothing)
 
                     'WR連携関連
-                    If gunyWEB_REPORT_OPTION = AppDefinitions.genmWebReportOption.Ari Then
+                    If gunyWEB_REPORT_OPTION = FKDef.genmWebReportOption.Ari Then
 
                         If ConnectToWebReportDB(strMsg) <> 0 Then
                             ' If the connection fails, only the upload is skipped; m_PriSkipFl is

@@ -2,7 +2,7 @@ Imports FarPoint.Win.Spread
 Imports GrapeCity.Win.Editors
 
 Partial Public Class DeliveryDocumentForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
 #Region "定数定義"
 
@@ -20,21 +20,21 @@ Partial Public Class DeliveryDocumentForm
     Private Sub FRM_DL11_001_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
         ' *** INI書き込み内容の変更時にはAppDefinitions.mcstrINIWriteVersionの内容を更新 ***
-        Call AppGlobals.FK01_WriteOpeLog("終了", "")
+        Call FK01.FK01_WriteOpeLog("終了", "")
 
         ' WindowState is written as its numeric enum value; the size and position are saved even
         ' when the window is maximized or minimized.
-        Call IniFileService.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Name, "WindowState", CStr(Me.WindowState))
-        Call IniFileService.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Name, "GamenWidth", CStr(Width))
-        Call IniFileService.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Name, "GamenHeight", CStr(Height))
-        Call IniFileService.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Name, "GamenTop", CStr(Top))
-        Call IniFileService.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Name, "GamenLeft", CStr(Left))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Name, "WindowState", CStr(Me.WindowState))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Name, "GamenWidth", CStr(Width))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Name, "GamenHeight", CStr(Height))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Name, "GamenTop", CStr(Top))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Name, "GamenLeft", CStr(Left))
 
         ' Preview is stored as "1" for checked and "0" otherwise.
         If chkPreview.Checked = True Then
-            Call IniFileService.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Name, "Preview", "1")
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Name, "Preview", "1")
         Else
-            Call IniFileService.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Name, "Preview", "0")
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Name, "Preview", "0")
         End If
 
         ' Runs after the values above so the common settings are written after this screen's own
@@ -50,7 +50,7 @@ Partial Public Class DeliveryDocumentForm
 
         ' F1 is left alone while a dropdown is open so the key reaches the open list instead of
         ' starting a search.
-        If ControlHelpers.GetCustomControlIsDroppedDown(Me.ActiveControl) = True Then
+        If CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) = True Then
             Exit Sub
         End If
         ' The form is disabled for the whole search, so this guard keeps F1 from starting a second
@@ -213,14 +213,14 @@ Partial Public Class DeliveryDocumentForm
             End If
 
             '操作履歴にLogを出す
-            Call AppGlobals.FK01_WriteOpeLog("検索", "発行区分" & sHakko_Kbn_Mei & ", 更新日: " & ChangeDateFrom.Text & " ～ " & ChangeDateTo.Text & ", 得意先コード: " & txtTokskCd.Text)
+            Call FK01.FK01_WriteOpeLog("検索", "発行区分" & sHakko_Kbn_Mei & ", 更新日: " & ChangeDateFrom.Text & " ～ " & ChangeDateTo.Text & ", 得意先コード: " & txtTokskCd.Text)
 
             spdBody.Visible = False
 
             '処理中画面生成
             If m_frmSyori IsNot Nothing Then
                 frmtmpTopGamen = Me
-                m_frmSyori = New ProgressForm(frmtmpTopGamen, True, {"データ取得中", "データ表示中"})
+                m_frmSyori = New FRM_COM09_001(frmtmpTopGamen, True, {"データ取得中", "データ表示中"})
                 m_frmSyori.SetBarValue(1, 0, 0)
             End If
 
@@ -231,7 +231,7 @@ Partial Public Class DeliveryDocumentForm
             End If
 
             'ＷＥＢリポート向け処理
-            If AppGlobals.gunyWEB_REPORT_OPTION = AppDefinitions.genmWebReportOption.Ari AndAlso _
+            If FK01.gunyWEB_REPORT_OPTION = FKDef.genmWebReportOption.Ari AndAlso _
                 chkWRRenkei.Checked Then
 
                 '取得データ退避
@@ -317,7 +317,7 @@ Partial Public Class DeliveryDocumentForm
 
             If m_frmSyori IsNot Nothing Then
                 If m_sokuden = False Then
-                    Call AppGlobals.FK01_FncToTopGamen(Me.Handle, ErrMsg)
+                    Call FK01.FK01_FncToTopGamen(Me.Handle, ErrMsg)
                 End If
 
                 ' Cleared here so the Finally block does not close the progress form a second
@@ -353,7 +353,7 @@ Partial Public Class DeliveryDocumentForm
             Try
                 If m_frmSyori IsNot Nothing Then
                     If m_sokuden = False Then
-                        Call AppGlobals.FK01_FncToTopGamen(Me.Handle, "")    '先頭の画面をハンドラとする
+                        Call FK01.FK01_FncToTopGamen(Me.Handle, "")    '先頭の画面をハンドラとする
                     End If
 
                     m_frmSyori.Close()
@@ -637,7 +637,7 @@ Partial Public Class DeliveryDocumentForm
                     Call SyoriBtnChg(SyoriBtnIdxCom.F6, SyoriBtnState.OutOfUse)
                     ' F7 is usable only when the web report option is Ari; F9 and F10 are always
                     ' usable once results are shown.
-                    If AppGlobals.gunyWEB_REPORT_OPTION = AppDefinitions.genmWebReportOption.Ari Then
+                    If FK01.gunyWEB_REPORT_OPTION = FKDef.genmWebReportOption.Ari Then
                         Call SyoriBtnChg(SyoriBtnIdxCom.F7, SyoriBtnState.CanUse)
                     Else
                         Call SyoriBtnChg(SyoriBtnIdxCom.F7, SyoriBtnState.OutOfUse)

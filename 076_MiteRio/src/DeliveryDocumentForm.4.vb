@@ -10,7 +10,7 @@ Imports AdvanceSoftware.VBReport.Shared
 Imports AdvanceSoftware.VBReport.Document
 
 Partial Public Class DeliveryDocumentForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
 #Region "定数、変数定義"
     '----------------------------------------------
@@ -424,7 +424,7 @@ Partial Public Class DeliveryDocumentForm
             PO_ErrMsg = ""
 
             ''処理中画面の表示
-            m_frmSyori = New ProgressForm(Me, True, New String() {"データ出力中"})
+            m_frmSyori = New FRM_COM09_001(Me, True, New String() {"データ出力中"})
             ' The bar's maximum is the number of selected slips. CountUp advances it once per
             ' slip.
             m_frmSyori.SetBarValue(m_dtPrintOn.Rows.Count, 0, 0)

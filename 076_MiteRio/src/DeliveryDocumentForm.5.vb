@@ -2,7 +2,7 @@ Imports AdvanceSoftware.VBReport
 
 Partial Public Class DeliveryDocumentForm
 
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
     '************************************************************************************************
     '* 機能：納品書を印字する
@@ -113,7 +113,7 @@ Partial Public Class DeliveryDocumentForm
 
                     If iRow <> 0 Then
                         '2行目以降の場合、2行の空白行を挿入
-                        If iMeisaiListCnt = (iMaxMeisai * iPage) + 1 AndAlso CInt(drMeisai.Item("LINE_NO")) < AppGlobals.gunyTAX_LAST_LINE_NO Then
+                        If iMeisaiListCnt = (iMaxMeisai * iPage) + 1 AndAlso CInt(drMeisai.Item("LINE_NO")) < FK01.gunyTAX_LAST_LINE_NO Then
 
                             ' 次頁へ
                             iPage = iPage + 1
@@ -133,7 +133,7 @@ Partial Public Class DeliveryDocumentForm
                     ' are stepped back here, and moved forward again at the end of this pass and
                     ' at the start of the next one, so the next row reuses the same slot. These
                     ' rows are still part of the totals summed above.
-                    If CInt(drMeisai.Item("LINE_NO")) >= AppGlobals.gunyTAX_LAST_LINE_NO Then
+                    If CInt(drMeisai.Item("LINE_NO")) >= FK01.gunyTAX_LAST_LINE_NO Then
                         iMeisaiListCnt = iMeisaiListCnt - 1
                         iCol = iCol - 3
                     Else
@@ -270,14 +270,14 @@ Partial Public Class DeliveryDocumentForm
                             If CDec(drMeisai.Item("INSU")) <> 0 Then
                                 Select Case MDL_DL11_Main.m_Joken.SurInjiDecZero
                                     Case DeliveryNoteQueries.enmInjiDecimalZero.Zero
-                                        .Cell("**員数", 0, iCol).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(drMeisai.Item("INSU").ToString, AppGlobals.gKetaSUR_SYOSU_DISP))
+                                        .Cell("**員数", 0, iCol).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(drMeisai.Item("INSU").ToString, FK01.gKetaSUR_SYOSU_DISP))
                                     Case DeliveryNoteQueries.enmInjiDecimalZero.Space
-                                        .Cell("**員数", 0, iCol).Value = Com06.ToCurrency(Com06.ToEffectiveDigit(drMeisai.Item("INSU").ToString, AppGlobals.gKetaSUR_SYOSU_DISP))
+                                        .Cell("**員数", 0, iCol).Value = Com06.ToCurrency(Com06.ToEffectiveDigit(drMeisai.Item("INSU").ToString, FK01.gKetaSUR_SYOSU_DISP))
                                     Case Else
-                                        If AppGlobals.gKetaSUR_SYOSU_DISP = 0 Then
-                                            .Cell("**員数", 0, iCol).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(drMeisai.Item("INSU").ToString, AppGlobals.gKetaSUR_SYOSU_DISP))
+                                        If FK01.gKetaSUR_SYOSU_DISP = 0 Then
+                                            .Cell("**員数", 0, iCol).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(drMeisai.Item("INSU").ToString, FK01.gKetaSUR_SYOSU_DISP))
                                         Else
-                                            .Cell("**員数", 0, iCol).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(drMeisai.Item("INSU").ToString, AppGlobals.gKetaSUR_SYOSU_DISP)).TrimEnd("0"c).TrimEnd("."c)
+                                            .Cell("**員数", 0, iCol).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(drMeisai.Item("INSU").ToString, FK01.gKetaSUR_SYOSU_DISP)).TrimEnd("0"c).TrimEnd("."c)
                                         End If
                                 End Select
                             End If
@@ -285,14 +285,14 @@ Partial Public Class DeliveryDocumentForm
                             If CDec(drMeisai.Item("JUR")) <> 0 Then
                                 Select Case MDL_DL11_Main.m_Joken.JurInjiDecZero
                                     Case DeliveryNoteQueries.enmInjiDecimalZero.Zero
-                                        .Cell("**重量", 0, iCol).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(drMeisai.Item("JUR").ToString, AppGlobals.gKetaJUR_SYOSU_DISP))
+                                        .Cell("**重量", 0, iCol).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(drMeisai.Item("JUR").ToString, FK01.gKetaJUR_SYOSU_DISP))
                                     Case DeliveryNoteQueries.enmInjiDecimalZero.Space
-                                        .Cell("**重量", 0, iCol).Value = Com06.ToCurrency(Com06.ToEffectiveDigit(drMeisai.Item("JUR").ToString, AppGlobals.gKetaJUR_SYOSU_DISP))
+                                        .Cell("**重量", 0, iCol).Value = Com06.ToCurrency(Com06.ToEffectiveDigit(drMeisai.Item("JUR").ToString, FK01.gKetaJUR_SYOSU_DISP))
                                     Case Else
-                                        If AppGlobals.gKetaJUR_SYOSU_DISP = 0 Then
-                                            .Cell("**重量", 0, iCol).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(drMeisai.Item("JUR").ToString, AppGlobals.gKetaJUR_SYOSU_DISP))
+                                        If FK01.gKetaJUR_SYOSU_DISP = 0 Then
+                                            .Cell("**重量", 0, iCol).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(drMeisai.Item("JUR").ToString, FK01.gKetaJUR_SYOSU_DISP))
                                         Else
-                                            .Cell("**重量", 0, iCol).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(drMeisai.Item("JUR").ToString, AppGlobals.gKetaJUR_SYOSU_DISP)).TrimEnd("0"c).TrimEnd("."c)
+                                            .Cell("**重量", 0, iCol).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(drMeisai.Item("JUR").ToString, FK01.gKetaJUR_SYOSU_DISP)).TrimEnd("0"c).TrimEnd("."c)
                                         End If
                                 End Select
                             End If
@@ -301,14 +301,14 @@ Partial Public Class DeliveryDocumentForm
                                 If CDec(drMeisai.Item("TANKA")) <> 0 Then
                                     Select Case MDL_DL11_Main.m_Joken.TankaInjiDecZero
                                         Case DeliveryNoteQueries.enmInjiDecimalZero.Zero
-                                            .Cell("**単価", 0, iCol).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(drMeisai.Item("TANKA").ToString, AppGlobals.gKetaTANKA_SYOSU_DISP))
+                                            .Cell("**単価", 0, iCol).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(drMeisai.Item("TANKA").ToString, FK01.gKetaTANKA_SYOSU_DISP))
                                         Case DeliveryNoteQueries.enmInjiDecimalZero.Space
-                                            .Cell("**単価", 0, iCol).Value = Com06.ToCurrency(Com06.ToEffectiveDigit(drMeisai.Item("TANKA").ToString, AppGlobals.gKetaTANKA_SYOSU_DISP))
+                                            .Cell("**単価", 0, iCol).Value = Com06.ToCurrency(Com06.ToEffectiveDigit(drMeisai.Item("TANKA").ToString, FK01.gKetaTANKA_SYOSU_DISP))
                                         Case Else
-                                            If AppGlobals.gKetaTANKA_SYOSU_DISP = 0 Then
-                                                .Cell("**単価", 0, iCol).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(drMeisai.Item("TANKA").ToString, AppGlobals.gKetaTANKA_SYOSU_DISP))
+                                            If FK01.gKetaTANKA_SYOSU_DISP = 0 Then
+                                                .Cell("**単価", 0, iCol).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(drMeisai.Item("TANKA").ToString, FK01.gKetaTANKA_SYOSU_DISP))
                                             Else
-                                                .Cell("**単価", 0, iCol).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(drMeisai.Item("TANKA").ToString, AppGlobals.gKetaTANKA_SYOSU_DISP)).TrimEnd("0"c).TrimEnd("."c)
+                                                .Cell("**単価", 0, iCol).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(drMeisai.Item("TANKA").ToString, FK01.gKetaTANKA_SYOSU_DISP)).TrimEnd("0"c).TrimEnd("."c)
                                             End If
                                     End Select
                                 End If
@@ -354,8 +354,8 @@ Partial Public Class DeliveryDocumentForm
                         ' row's TAX_PROC_FL decides the summary labels. DenSoto, DenUti and
                         ' DenMeisaiSoto get an amount line plus a tax line per rate; other flags
                         ' get the amount line only.
-                        Select Case CType(drMeisai.Item("TAX_PROC_FL"), AppDefinitions.genmTaxProcFl)
-                            Case AppDefinitions.genmTaxProcFl.DenSoto, AppDefinitions.genmTaxProcFl.DenUti, AppDefinitions.genmTaxProcFl.DenMeisaiSoto
+                        Select Case CType(drMeisai.Item("TAX_PROC_FL"), FKDef.genmTaxProcFl)
+                            Case FKDef.genmTaxProcFl.DenSoto, FKDef.genmTaxProcFl.DenUti, FKDef.genmTaxProcFl.DenMeisaiSoto
                                 taxTargetLine = 1
                             Case Else
                                 taxTargetLine = 0
@@ -407,8 +407,8 @@ Partial Public Class DeliveryDocumentForm
                                             ' For DenUti the per-rate amount is labelled
                                             ' tax-included; for every other flag it is labelled
                                             ' tax-excluded.
-                                            Select Case CType(drMeisai.Item("TAX_PROC_FL"), AppDefinitions.genmTaxProcFl)
-                                                Case AppDefinitions.genmTaxProcFl.DenUti
+                                            Select Case CType(drMeisai.Item("TAX_PROC_FL"), FKDef.genmTaxProcFl)
+                                                Case FKDef.genmTaxProcFl.DenUti
                                                     .Cell("**品名", 0, iCol).Value = "税込金額" & " " & "(" & sSrc & ")"
                                                     .Cell("**金額", 0, iCol).Value = m_TotalByZeirit(i).Amount
                                                 Case Else
@@ -420,11 +420,11 @@ Partial Public Class DeliveryDocumentForm
                                         Else
                                             ' Only flags that set taxTargetLine to 1 can reach
                                             ' this branch, so the list of cases is complete.
-                                            Select Case CType(drMeisai.Item("TAX_PROC_FL"), AppDefinitions.genmTaxProcFl)
-                                                Case AppDefinitions.genmTaxProcFl.DenSoto, AppDefinitions.genmTaxProcFl.DenMeisaiSoto
+                                            Select Case CType(drMeisai.Item("TAX_PROC_FL"), FKDef.genmTaxProcFl)
+                                                Case FKDef.genmTaxProcFl.DenSoto, FKDef.genmTaxProcFl.DenMeisaiSoto
                                                     .Cell("**品名", 0, iCol).Value = "消費税" & "   (" & sSrc & ")"
                                                     .Cell("**金額", 0, iCol).Value = m_TotalByZeirit(i).Tax
-                                                Case AppDefinitions.genmTaxProcFl.DenUti
+                                                Case FKDef.genmTaxProcFl.DenUti
                                                     .Cell("**品名", 0, iCol).Value = "内消費税" & " " & "(" & sSrc & ")"
                                                     .Cell("**金額", 0, iCol).Value = m_TotalByZeirit(i).Tax
                                             End Select
@@ -462,14 +462,14 @@ Partial Public Class DeliveryDocumentForm
                 If dIsuAll <> 0 Then
                     Select Case MDL_DL11_Main.m_Joken.SurInjiDecZero
                         Case DeliveryNoteQueries.enmInjiDecimalZero.Zero
-                            .Cell("**員数計", 0, 0).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(dIsuAll.ToString, AppGlobals.gKetaSUR_SYOSU_DISP))
+                            .Cell("**員数計", 0, 0).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(dIsuAll.ToString, FK01.gKetaSUR_SYOSU_DISP))
                         Case DeliveryNoteQueries.enmInjiDecimalZero.Space
-                            .Cell("**員数計", 0, 0).Value = Com06.ToCurrency(Com06.ToEffectiveDigit(dIsuAll.ToString, AppGlobals.gKetaSUR_SYOSU_DISP))
+                            .Cell("**員数計", 0, 0).Value = Com06.ToCurrency(Com06.ToEffectiveDigit(dIsuAll.ToString, FK01.gKetaSUR_SYOSU_DISP))
                         Case Else
-                            If AppGlobals.gKetaSUR_SYOSU_DISP = 0 Then
-                                .Cell("**員数計", 0, 0).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(dIsuAll.ToString, AppGlobals.gKetaSUR_SYOSU_DISP))
+                            If FK01.gKetaSUR_SYOSU_DISP = 0 Then
+                                .Cell("**員数計", 0, 0).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(dIsuAll.ToString, FK01.gKetaSUR_SYOSU_DISP))
                             Else
-                                .Cell("**員数計", 0, 0).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(dIsuAll.ToString, AppGlobals.gKetaSUR_SYOSU_DISP)).TrimEnd("0"c).TrimEnd("."c)
+                                .Cell("**員数計", 0, 0).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(dIsuAll.ToString, FK01.gKetaSUR_SYOSU_DISP)).TrimEnd("0"c).TrimEnd("."c)
                             End If
                     End Select
                 End If
@@ -477,14 +477,14 @@ Partial Public Class DeliveryDocumentForm
                 If dJurAll <> 0 Then
                     Select Case MDL_DL11_Main.m_Joken.JurInjiDecZero
                         Case DeliveryNoteQueries.enmInjiDecimalZero.Zero
-                            .Cell("**重量計", 0, 0).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(dJurAll.ToString, AppGlobals.gKetaJUR_SYOSU_DISP))
+                            .Cell("**重量計", 0, 0).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(dJurAll.ToString, FK01.gKetaJUR_SYOSU_DISP))
                         Case DeliveryNoteQueries.enmInjiDecimalZero.Space
-                            .Cell("**重量計", 0, 0).Value = Com06.ToCurrency(Com06.ToEffectiveDigit(dJurAll.ToString, AppGlobals.gKetaJUR_SYOSU_DISP))
+                            .Cell("**重量計", 0, 0).Value = Com06.ToCurrency(Com06.ToEffectiveDigit(dJurAll.ToString, FK01.gKetaJUR_SYOSU_DISP))
                         Case Else
-                            If AppGlobals.gKetaJUR_SYOSU_DISP = 0 Then
-                                .Cell("**重量計", 0, 0).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(dJurAll.ToString, AppGlobals.gKetaJUR_SYOSU_DISP))
+                            If FK01.gKetaJUR_SYOSU_DISP = 0 Then
+                                .Cell("**重量計", 0, 0).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(dJurAll.ToString, FK01.gKetaJUR_SYOSU_DISP))
                             Else
-                                .Cell("**重量計", 0, 0).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(dJurAll.ToString, AppGlobals.gKetaJUR_SYOSU_DISP)).TrimEnd("0"c).TrimEnd("."c)
+                                .Cell("**重量計", 0, 0).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(dJurAll.ToString, FK01.gKetaJUR_SYOSU_DISP)).TrimEnd("0"c).TrimEnd("."c)
                             End If
                     End Select
                 End If

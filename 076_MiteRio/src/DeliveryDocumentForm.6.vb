@@ -5,7 +5,7 @@ Imports FarPoint.Win.Spread.Model
 Imports FarPoint.Win
 Imports AdvanceSoftware.VBReport
 Partial Public Class DeliveryDocumentForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
 #Region "コントロール"
 #End Region
@@ -318,7 +318,7 @@ Partial Public Class DeliveryDocumentForm
 
             'ソート条件表示
             strData = ""
-            IniFileService.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "SortTokskCd", strData)
+            Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "SortTokskCd", strData)
             If strData = "1" Then
                 m_Joken.SortTokskCd = True
             Else
@@ -327,7 +327,7 @@ Partial Public Class DeliveryDocumentForm
 
             '直接プレビュー
             strData = ""
-            IniFileService.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "SokudenPreviewOn", strData)
+            Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "SokudenPreviewOn", strData)
             ' Preview is off only for an explicit "0"; a missing key or any other value turns it
             ' on. Sort by customer code, by contrast, is on only for "1".
             If strData = "0" Then
@@ -357,16 +357,16 @@ Partial Public Class DeliveryDocumentForm
             'ソート条件表示
             If m_Joken.SortTokskCd Then
                 ' The values written here are "1" and "0", the forms ReadIni tests for.
-                IniFileService.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "SortTokskCd", "1")
+                Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "SortTokskCd", "1")
             Else
-                IniFileService.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "SortTokskCd", "0")
+                Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "SortTokskCd", "0")
             End If
 
             '直接プレビュー
             If m_Joken.SokudenPreviewOn Then
-                IniFileService.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "SokudenPreviewOn", "1")
+                Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "SokudenPreviewOn", "1")
             Else
-                IniFileService.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "SokudenPreviewOn", "0")
+                Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "SokudenPreviewOn", "0")
             End If
 
             intResult = 0

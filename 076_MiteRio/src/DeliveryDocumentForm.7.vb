@@ -6,7 +6,7 @@ Imports FarPoint.Win
 
 
 Partial Public Class DeliveryDocumentForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
 #Region " Windows フォーム デザイナ生成コード "
 
@@ -201,7 +201,7 @@ Partial Public Class DeliveryDocumentForm
                     m_PgTableInfo.PG_NM = m_nowDocNm
 
                     '印刷開始
-                    m_frmSyori = New ProgressForm(Me, True, New String() {"アップロード中　　" & m_nowDocNm})
+                    m_frmSyori = New FRM_COM09_001(Me, True, New String() {"アップロード中　　" & m_nowDocNm})
                     ' The bar maximum is the total row count, because CountUp runs once per row,
                     ' including skipped rows and extra rows of multi-row slips.
                     m_frmSyori.SetBarValue(m_dtPrintOn.Rows.Count, 0, 0)

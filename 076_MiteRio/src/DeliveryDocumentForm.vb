@@ -8,7 +8,7 @@ Imports OfficeOpenXml
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class DeliveryDocumentForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
     'Windows フォーム デザイナーで必要です。
     Private components As System.ComponentModel.IContainer

@@ -110,7 +110,7 @@ Module DeliveryNoteQueries
             Me.NounyuNm_Like = ""
             ' The office filter starts at the login office only when gunyKNSK_INIT_JIGYOU is
             ' LoginJigyou. Otherwise it starts empty and matches every office.
-            If gunyKNSK_INIT_JIGYOU = AppDefinitions.genmKnskInitJigyou.LoginJigyou Then
+            If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
                 Me.JigyouCd = gstrInpJigyou
             Else
                 Me.JigyouCd = ""
@@ -469,7 +469,7 @@ Module DeliveryNoteQueries
     ''' <param name="PO_ErrMsg">エラーであればエラーメッセージが設定されます（戻り値が0以外の場合）</param>
     ''' <returns>処理結果(0=取得成功)</returns>
     ''' <remarks></remarks>
-    Public Function SearchNhnPrnFl(ByVal PI_DataNo As String, ByRef PI_NhnPrnFl As AppDefinitions.genmNhnPrnFl, ByRef PO_ErrMsg As String) As Integer
+    Public Function SearchNhnPrnFl(ByVal PI_DataNo As String, ByRef PI_NhnPrnFl As FKDef.genmNhnPrnFl, ByRef PO_ErrMsg As String) As Integer
         Dim stbSQL As New System.Text.StringBuilder
         Dim Com01Err As Com01Def.Com01Err
         Dim ds As DataSet = Nothing
@@ -510,7 +510,7 @@ Module DeliveryNoteQueries
 
             ' Only the first row is read. The cast to genmNhnPrnFl does not check the range, so an
             ' unknown stored value passes through as a bare number.
-            PI_NhnPrnFl = CType(CInt(ds.Tables(0).Rows(0).Item("NHN_PRN_FL")), AppDefinitions.genmNhnPrnFl)
+            PI_NhnPrnFl = CType(CInt(ds.Tables(0).Rows(0).Item("NHN_PRN_FL")), FKDef.genmNhnPrnFl)
             SearchNhnPrnFl = 0
 
             Exit Function

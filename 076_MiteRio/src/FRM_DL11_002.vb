@@ -26,7 +26,7 @@ Public Class FRM_DL11_002
         ' the saved height would be 20.
         Try
             '外観設定
-            Call ControlHelpers.SetShortcuts(Me, GcShortcut1, Nothing, True)
+            Call CtlDef.SetShortcuts(Me, GcShortcut1, Nothing, True)
 
             m_chkInsatuOn(0) = Me.chkInsatuOn_Nouhin        '納品書
             m_chkInsatuOn(1) = Me.chkInsatuOn_Hikae         '納品書控
@@ -73,7 +73,7 @@ Public Class FRM_DL11_002
     Private Sub FRM_DL11_002_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
 
         'ドロップダウンリスト表示中は、処理を行なわない
-        If ControlHelpers.GetCustomControlIsDroppedDown(Me.ActiveControl) Then Exit Sub
+        If CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) Then Exit Sub
 
         ' Keys are ignored while the form is disabled, so Esc or F5 cannot run cancel or save
         ' then.
@@ -105,7 +105,7 @@ Public Class FRM_DL11_002
             Call txtJyuNoTo_Validated(Nothing, Nothing)
 
             'オペレーションログの出力
-            Call AppGlobals.FK01_WriteOpeLog("設定", "詳細設定の保存")
+            Call FK01.FK01_WriteOpeLog("設定", "詳細設定の保存")
 
             '呼出元へ条件設定
             If SetJoken(strMsg) < 0 Then Exit Sub
@@ -119,7 +119,7 @@ Public Class FRM_DL11_002
             ' section.
             For i = 0 To 5
                 'プリンター
-                Call IniFileService.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, _
+                Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, _
                                         Replace(Me.Name, "002", "001"), _
                                         MDL_DL11_Main.m_iniKeyPrinterNm(i), _
                                         m_cboPrinter(i).SelectedItem.Text)
@@ -127,12 +127,12 @@ Public Class FRM_DL11_002
                 'プリンター印刷する
                 If m_chkInsatuOn(i).Checked Then
                     ' Printing on/off is stored as "1" or "0"; InitPrinter treats "0" as off.
-                    Call IniFileService.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, _
+                    Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, _
                                             Replace(Me.Name, "002", "001"), _
                                             MDL_DL11_Main.m_iniKeyInsatuOn(i), _
                                             "1")
                 Else
-                    Call IniFileService.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, _
+                    Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, _
                                             Replace(Me.Name, "002", "001"), _
                                             MDL_DL11_Main.m_iniKeyInsatuOn(i), _
                                             "0")
@@ -228,7 +228,7 @@ Public Class FRM_DL11_002
                 str_Ret = ""
 
                 'プリンター
-                r = IniFileService.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, _
+                r = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, _
                                 Replace(Me.Name, "002", "001"), _
                                 MDL_DL11_Main.m_iniKeyPrinterNm(i), _
                                 strTempIni)
@@ -239,7 +239,7 @@ Public Class FRM_DL11_002
                 strPrinter = Com02.Com02_CheckWanPrinter(strPrinter, "", False)
 
                 'プリンターのリスト作成
-                strComboItem = ComboHelper.FK04_GetPrinter(str_Ret)
+                strComboItem = FK04.FK04_GetPrinter(str_Ret)
 
                 ' Every combo gets the full printer list, because each document type can use a
                 ' different printer.
@@ -251,14 +251,14 @@ Public Class FRM_DL11_002
                 ' FK04_GetPrinter, is tried, and then the first list entry is used if nothing
                 ' matched.
                 If strPrinter <> "" Then
-                    Call ComboHelper.FK04_GetComboSelectIndex(cboData, strPrinter, True, 0, 1)
+                    Call FK04.FK04_GetComboSelectIndex(cboData, strPrinter, True, 0, 1)
                 Else
-                    Call ComboHelper.FK04_GetComboSelectIndex(cboData, str_Ret, True, 0, 1)
+                    Call FK04.FK04_GetComboSelectIndex(cboData, str_Ret, True, 0, 1)
                     If cboData.SelectedIndex = -1 And cboData.Items.Count > 0 Then cboData.SelectedIndex = 0
                 End If
 
                 'プリンター印刷する
-                r = IniFileService.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, _
+                r = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, _
                                 Replace(Me.Name, "002", "001"), _
                                 MDL_DL11_Main.m_iniKeyInsatuOn(i), _
                                 strTempIni)
@@ -414,7 +414,7 @@ Public Class FRM_DL11_002
                 chkSokudenPreviewOn.Checked = .SokudenPreviewOn
 
                 'WebReport項目の表示設定
-                If AppGlobals.gunyWEB_REPORT_OPTION = AppDefinitions.genmWebReportOption.Ari Then
+                If FK01.gunyWEB_REPORT_OPTION = FKDef.genmWebReportOption.Ari Then
                     ' This only hides the WebReport checkboxes; SetJoken still copies their
                     ' checked state back whether or not they are visible.
                     Me.lblWebReport.Visible = True

@@ -25,7 +25,7 @@ Module MDL_DL11_Main
 
     Public m_Joken As DeliveryNoteQueries.Joken = Nothing
 
-    Public m_frmSyori As ProgressForm = Nothing
+    Public m_frmSyori As FRM_COM09_001 = Nothing
 
     ''' <summary>
     ''' Both key arrays are read by the same index, so their entry order must match.
@@ -87,16 +87,16 @@ Module MDL_DL11_Main
             ' This must run before any window is created.
             System.Windows.Forms.Application.SetCompatibleTextRenderingDefault(False)
 
-            AppGlobals.gstrPgID = C_PG_ID
+            FK01.gstrPgID = C_PG_ID
 
             ' On a non-zero result any text in strMsg is still shown by the Finally block, and the
             ' mutex is released there.
-            If AppGlobals.FK01_Initialize(True, strMsg) <> 0 Then
+            If FK01.FK01_Initialize(True, strMsg) <> 0 Then
                 Exit Sub
             End If
 
             '操作ログ（起動）出力
-            AppGlobals.FK01_WriteOpeLog("起動", "")
+            FK01.FK01_WriteOpeLog("起動", "")
 
             '初期メニューフォーム表示
             Using frmMain = New DeliveryDocumentForm
@@ -108,7 +108,7 @@ Module MDL_DL11_Main
             End Using
 
             ' This is skipped when an exception is thrown.
-            AppGlobals.FK01_Finalize()
+            FK01.FK01_Finalize()
         Catch ex As Exception
             Dim objTrace As New System.Diagnostics.StackTrace
             Dim objFrm As System.Diagnostics.StackFrame

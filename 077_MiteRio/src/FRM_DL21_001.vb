@@ -226,8 +226,8 @@ Public Class FRM_DL21_001
                     ' Searches all issue states, because the given order may already be issued.
                     Me.rdoHakkoAll.Checked = True
                     Dim previewFlag As Boolean
-                    Dim ss As FKDef.genmPrdState = CInt(FK01.gstrAddParam(5))  '0=見積中,1=注文中,2=入荷済
-                    If ss = FKDef.genmPrdState.Mit Then
+                    Dim ss As FKDef.genmHtuState = CInt(FK01.gstrAddParam(5))  '0=見積中,1=注文中,2=入荷済
+                    If ss = FKDef.genmHtuState.Mit Then
                         MDL_DL21_Main.m_Joken.HtuState = FKDef.genmHtuState.Mit
                     Else
                         MDL_DL21_Main.m_Joken.HtuState = FKDef.genmHtuState.Htu
@@ -670,7 +670,7 @@ Public Class FRM_DL21_001
             ''仕入先
             MDL_DL21_Main.m_Joken.SirskCd = Me.txtSirskCd.Text.Trim
             ''事業所
-            MDL_DL21_Main.m_Joken.JigyouCd() = CType(Me.cboJigyou.SelectedItem.Tag, String).Trim()
+            MDL_DL21_Main.m_Joken.JigyouCd = CType(Me.cboJigyou.SelectedItem.Tag, String).Trim()
 
             ''プログレスバーのカウントアップ
             If MDL_DL21_Main.m_frmSyori Is Nothing = False Then

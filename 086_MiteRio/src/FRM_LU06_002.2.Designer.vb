@@ -392,7 +392,7 @@ Partial Class FRM_LU06_002
         Me.txtInpman.orgNeedKeyDownSansyo = True
         Me.txtInpman.orgNeedValidCheck = True
         Me.txtInpman.orgNeedZaikoYou = False
-        Me.txtInpman.orgSiyoFlg = FK02.UsageCategory.SiyoAll
+        Me.txtInpman.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtInpman.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Tanto
         Me.txtInpman.Size = New System.Drawing.Size(55, 19)
         Me.txtInpman.TabIndex = 15
@@ -721,7 +721,7 @@ Partial Class FRM_LU06_002
         Me.txtTokskCd.orgNeedKeyDownSansyo = True
         Me.txtTokskCd.orgNeedValidCheck = True
         Me.txtTokskCd.orgNeedZaikoYou = False
-        Me.txtTokskCd.orgSiyoFlg = FK02.UsageCategory.SiyoAll
+        Me.txtTokskCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTokskCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Toksk
         Me.txtTokskCd.Size = New System.Drawing.Size(126, 19)
         Me.txtTokskCd.TabIndex = 8
@@ -770,7 +770,7 @@ Partial Class FRM_LU06_002
         Me.txtNounyuCd.orgNeedKeyDownSansyo = True
         Me.txtNounyuCd.orgNeedValidCheck = True
         Me.txtNounyuCd.orgNeedZaikoYou = False
-        Me.txtNounyuCd.orgSiyoFlg = FK02.UsageCategory.SiyoAll
+        Me.txtNounyuCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtNounyuCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Nounyu
         Me.txtNounyuCd.Size = New System.Drawing.Size(126, 19)
         Me.txtNounyuCd.TabIndex = 9
@@ -810,7 +810,7 @@ Partial Class FRM_LU06_002
         Me.txtBukaCd.orgNeedKeyDownSansyo = True
         Me.txtBukaCd.orgNeedValidCheck = True
         Me.txtBukaCd.orgNeedZaikoYou = False
-        Me.txtBukaCd.orgSiyoFlg = FK02.UsageCategory.SiyoAll
+        Me.txtBukaCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtBukaCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Buka
         Me.txtBukaCd.Size = New System.Drawing.Size(55, 19)
         Me.txtBukaCd.TabIndex = 4
@@ -841,7 +841,7 @@ Partial Class FRM_LU06_002
         Me.txtTikuCd.orgNeedKeyDownSansyo = True
         Me.txtTikuCd.orgNeedValidCheck = True
         Me.txtTikuCd.orgNeedZaikoYou = False
-        Me.txtTikuCd.orgSiyoFlg = FK02.UsageCategory.SiyoAll
+        Me.txtTikuCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTikuCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Tiku
         Me.txtTikuCd.Size = New System.Drawing.Size(55, 19)
         Me.txtTikuCd.TabIndex = 11
@@ -872,7 +872,7 @@ Partial Class FRM_LU06_002
         Me.txtTanCd.orgNeedKeyDownSansyo = True
         Me.txtTanCd.orgNeedValidCheck = True
         Me.txtTanCd.orgNeedZaikoYou = False
-        Me.txtTanCd.orgSiyoFlg = FK02.UsageCategory.SiyoAll
+        Me.txtTanCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTanCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Tanto
         Me.txtTanCd.Size = New System.Drawing.Size(55, 19)
         Me.txtTanCd.TabIndex = 5

@@ -109,7 +109,7 @@ Partial Class FRM_LU06_002
         Me.txtHinCdFr.orgNeedKeyDownSansyo = True
         Me.txtHinCdFr.orgNeedValidCheck = True
         Me.txtHinCdFr.orgNeedZaikoYou = False
-        Me.txtHinCdFr.orgSiyoFlg = FK02.UsageCategory.SiyoAll
+        Me.txtHinCdFr.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinCdFr.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Hin
         Me.txtHinCdFr.Size = New System.Drawing.Size(176, 19)
         Me.txtHinCdFr.TabIndex = 2
@@ -170,7 +170,7 @@ Partial Class FRM_LU06_002
         Me.txtHinCdTo.orgNeedKeyDownSansyo = True
         Me.txtHinCdTo.orgNeedValidCheck = True
         Me.txtHinCdTo.orgNeedZaikoYou = False
-        Me.txtHinCdTo.orgSiyoFlg = FK02.UsageCategory.SiyoAll
+        Me.txtHinCdTo.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinCdTo.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Hin
         Me.txtHinCdTo.Size = New System.Drawing.Size(177, 19)
         Me.txtHinCdTo.TabIndex = 3
@@ -210,7 +210,7 @@ Partial Class FRM_LU06_002
         Me.txtSirskCd.orgNeedKeyDownSansyo = True
         Me.txtSirskCd.orgNeedValidCheck = True
         Me.txtSirskCd.orgNeedZaikoYou = False
-        Me.txtSirskCd.orgSiyoFlg = FK02.UsageCategory.SiyoAll
+        Me.txtSirskCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtSirskCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Sirsk
         Me.txtSirskCd.Size = New System.Drawing.Size(126, 19)
         Me.txtSirskCd.TabIndex = 19
@@ -271,7 +271,7 @@ Partial Class FRM_LU06_002
         Me.txtSoukoCd.orgNeedKeyDownSansyo = True
         Me.txtSoukoCd.orgNeedValidCheck = True
         Me.txtSoukoCd.orgNeedZaikoYou = False
-        Me.txtSoukoCd.orgSiyoFlg = FK02.UsageCategory.SiyoAll
+        Me.txtSoukoCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtSoukoCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Souko
         Me.txtSoukoCd.Size = New System.Drawing.Size(55, 19)
         Me.txtSoukoCd.TabIndex = 1
@@ -835,7 +835,7 @@ Partial Class FRM_LU06_002
         Me.txtHinBnrCd6.orgNeedKeyDownSansyo = True
         Me.txtHinBnrCd6.orgNeedValidCheck = True
         Me.txtHinBnrCd6.orgNeedZaikoYou = False
-        Me.txtHinBnrCd6.orgSiyoFlg = FK02.UsageCategory.SiyoAll
+        Me.txtHinBnrCd6.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinBnrCd6.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr6
         Me.txtHinBnrCd6.Size = New System.Drawing.Size(55, 19)
         Me.txtHinBnrCd6.TabIndex = 75
@@ -875,7 +875,7 @@ Partial Class FRM_LU06_002
         Me.txtHinBnrCd5.orgNeedKeyDownSansyo = True
         Me.txtHinBnrCd5.orgNeedValidCheck = True
         Me.txtHinBnrCd5.orgNeedZaikoYou = False
-        Me.txtHinBnrCd5.orgSiyoFlg = FK02.UsageCategory.SiyoAll
+        Me.txtHinBnrCd5.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinBnrCd5.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr5
         Me.txtHinBnrCd5.Size = New System.Drawing.Size(55, 19)
         Me.txtHinBnrCd5.TabIndex = 74
@@ -915,7 +915,7 @@ Partial Class FRM_LU06_002
         Me.txtHinBnrCd4.orgNeedKeyDownSansyo = True
         Me.txtHinBnrCd4.orgNeedValidCheck = True
         Me.txtHinBnrCd4.orgNeedZaikoYou = False
-        Me.txtHinBnrCd4.orgSiyoFlg = FK02.UsageCategory.SiyoAll
+        Me.txtHinBnrCd4.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinBnrCd4.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr4
         Me.txtHinBnrCd4.Size = New System.Drawing.Size(55, 19)
         Me.txtHinBnrCd4.TabIndex = 73
@@ -985,7 +985,7 @@ Partial Class FRM_LU06_002
         Me.txtHinBnrCd3.orgNeedKeyDownSansyo = True
         Me.txtHinBnrCd3.orgNeedValidCheck = True
         Me.txtHinBnrCd3.orgNeedZaikoYou = False
-        Me.txtHinBnrCd3.orgSiyoFlg = FK02.UsageCategory.SiyoAll
+        Me.txtHinBnrCd3.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinBnrCd3.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr3
         Me.txtHinBnrCd3.Size = New System.Drawing.Size(55, 19)
         Me.txtHinBnrCd3.TabIndex = 66
@@ -1025,7 +1025,7 @@ Partial Class FRM_LU06_002
         Me.txtHinBnrCd2.orgNeedKeyDownSansyo = True
         Me.txtHinBnrCd2.orgNeedValidCheck = True
         Me.txtHinBnrCd2.orgNeedZaikoYou = False
-        Me.txtHinBnrCd2.orgSiyoFlg = FK02.UsageCategory.SiyoAll
+        Me.txtHinBnrCd2.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinBnrCd2.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr2
         Me.txtHinBnrCd2.Size = New System.Drawing.Size(55, 19)
         Me.txtHinBnrCd2.TabIndex = 65
@@ -1065,7 +1065,7 @@ Partial Class FRM_LU06_002
         Me.txtHinBnrCd1.orgNeedKeyDownSansyo = True
         Me.txtHinBnrCd1.orgNeedValidCheck = True
         Me.txtHinBnrCd1.orgNeedZaikoYou = False
-        Me.txtHinBnrCd1.orgSiyoFlg = FK02.UsageCategory.SiyoAll
+        Me.txtHinBnrCd1.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinBnrCd1.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr1
         Me.txtHinBnrCd1.Size = New System.Drawing.Size(55, 19)
         Me.txtHinBnrCd1.TabIndex = 64

@@ -355,7 +355,7 @@ Partial Public Class FRM_LU06_002
         Me.txtTokBnrCd.orgNeedKeyDownSansyo = True
         Me.txtTokBnrCd.orgNeedValidCheck = True
         Me.txtTokBnrCd.orgNeedZaikoYou = False
-        Me.txtTokBnrCd.orgSiyoFlg = UsageCategory.SiyoAll
+        Me.txtTokBnrCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTokBnrCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.TokskBnr
         Me.txtTokBnrCd.Size = New System.Drawing.Size(55, 19)
         Me.txtTokBnrCd.TabIndex = 5
@@ -428,7 +428,7 @@ Partial Public Class FRM_LU06_002
         Me.txtTokBukaCd.orgNeedKeyDownSansyo = True
         Me.txtTokBukaCd.orgNeedValidCheck = True
         Me.txtTokBukaCd.orgNeedZaikoYou = False
-        Me.txtTokBukaCd.orgSiyoFlg = UsageCategory.SiyoAll
+        Me.txtTokBukaCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTokBukaCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Buka
         Me.txtTokBukaCd.Size = New System.Drawing.Size(55, 19)
         Me.txtTokBukaCd.TabIndex = 8
@@ -468,7 +468,7 @@ Partial Public Class FRM_LU06_002
         Me.txtTokTanCd.orgNeedKeyDownSansyo = True
         Me.txtTokTanCd.orgNeedValidCheck = True
         Me.txtTokTanCd.orgNeedZaikoYou = False
-        Me.txtTokTanCd.orgSiyoFlg = UsageCategory.SiyoAll
+        Me.txtTokTanCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTokTanCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Tanto
         Me.txtTokTanCd.Size = New System.Drawing.Size(55, 19)
         Me.txtTokTanCd.TabIndex = 9

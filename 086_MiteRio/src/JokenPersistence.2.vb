@@ -128,7 +128,7 @@ Partial Module JokenPersistence
         If PI_Joken.ZeiKomi = False Then
             SbSQL.AppendLine(" NOT DN.ZEIDEN_FL = " & 1 & " AND ")
         Else
-            If PI_Joken.ZeiSyutuHou = SalesDefinitions.genmZeiSansyutu.Gyou Then
+            If PI_Joken.ZeiSyutuHou = FKDef.genmZeiSansyutu.Gyou Then
 
                 SbSQL.AppendLine(" NOT (DN.ZEIDEN_FL = " & 1 & " AND JB.ZEIOFF = 0 AND JB.ZEI = 0 ) AND ")
 

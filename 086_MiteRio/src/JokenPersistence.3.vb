@@ -123,7 +123,7 @@ Partial Module JokenPersistence
             sb.AppendLine(" (JB.INSU) AS INSU, (JB.JUR) AS JUR, ")
             '対象金額（税込、税抜）
             If PI_Joken.ZeiKomi Then
-                If PI_Joken.ZeiSyutuHou = SalesDefinitions.genmZeiSansyutu.Gyou Then
+                If PI_Joken.ZeiSyutuHou = FKDef.genmZeiSansyutu.Gyou Then
                     '行伝票税区分（一括税額と本体金額を合わせた金額）
                     sb.AppendLine(" (JB.ZEIOFF + JB.ZEI) AS TARGET_KIN, ")
                 Else

@@ -116,7 +116,7 @@ Partial Module JokenPersistence
                 End If
             End If
             '消費税算出方法
-            wkDr = wkDt.Rows.Find(wkUnyoId & "ZeiSyutuHou") : If wkDr IsNot Nothing Then PO_Joken.ZeiSyutuHou = CType(wkDr("UNYO_VAL"), SalesDefinitions.genmZeiSansyutu)
+            wkDr = wkDt.Rows.Find(wkUnyoId & "ZeiSyutuHou") : If wkDr IsNot Nothing Then PO_Joken.ZeiSyutuHou = CType(wkDr("UNYO_VAL"), FKDef.genmZeiSansyutu)
             '表示例1
             wkDr = wkDt.Rows.Find(wkUnyoId & "Hyoji_1")
             If wkDr IsNot Nothing Then

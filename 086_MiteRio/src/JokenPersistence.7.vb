@@ -173,7 +173,7 @@ Partial Module JokenPersistence
                     ' When the third dimension is not used, a blank upper cell still takes its
                     ' place, so the column count and the position of 長さ stay the same under either
                     ' setting.
-                    If gunyUSE_SUNPOU_3 = USE_SUNPOU_3.NoUse Then
+                    If gunyUSE_SUNPOU_3 = FKDef.genmKyokaKbn.Nasi Then
                         PO_Joken.AddHyoji(1, MakeCellDef(""))
                         PO_Joken.AddHyoji(2, MakeCellDef("長さ"))
                     Else
@@ -230,7 +230,7 @@ Partial Module JokenPersistence
                     PO_Joken.AddHyoji(2, MakeCellDef("品名"))
                     PO_Joken.AddHyoji(1, MakeCellDef("寸法１"))
                     PO_Joken.AddHyoji(2, MakeCellDef("寸法２"))
-                    If gunyUSE_SUNPOU_3 = USE_SUNPOU_3.NoUse Then
+                    If gunyUSE_SUNPOU_3 = FKDef.genmKyokaKbn.Nasi Then
                         PO_Joken.AddHyoji(1, MakeCellDef(""))
                         PO_Joken.AddHyoji(2, MakeCellDef("長さ"))
                     Else
@@ -297,7 +297,7 @@ Partial Module JokenPersistence
                     PO_Joken.AddHyoji(2, MakeCellDef("品名"))
                     PO_Joken.AddHyoji(1, MakeCellDef("寸法１"))
                     PO_Joken.AddHyoji(2, MakeCellDef("寸法２"))
-                    If gunyUSE_SUNPOU_3 = USE_SUNPOU_3.NoUse Then
+                    If gunyUSE_SUNPOU_3 = FKDef.genmKyokaKbn.Nasi Then
                         PO_Joken.AddHyoji(1, MakeCellDef(""))
                         PO_Joken.AddHyoji(2, MakeCellDef("長さ"))
                     Else

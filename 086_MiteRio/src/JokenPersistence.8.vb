@@ -20,11 +20,11 @@ Partial Module JokenPersistence
 
             '選択された出力項目
             strCol = ""
-            For intIdx As Integer = 0 To UBound(ExportColumns.gusrFK12_ColSelect)
+            For intIdx As Integer = 0 To UBound(FK12.gusrFK12_ColSelect)
                 If strCol <> "" Then
                     strCol &= ", "
                 End If
-                strCol &= ExportColumns.gusrFK12_ColSelect(intIdx).SqlColNm
+                strCol &= FK12.gusrFK12_ColSelect(intIdx).SqlColNm
             Next
 
             '残数項目がある場合は出荷集計ワークを作成
@@ -46,7 +46,7 @@ Partial Module JokenPersistence
                 sbSQL.AppendLine(" AND DN.ZEIDEN_FL = " & 0 & " ")
             End If
             If strCol.IndexOf("ZAN_INSU") >= 0 Or strCol.IndexOf("ZAN_JUR") >= 0 Or strCol.IndexOf("ZAN_KIN") >= 0 Then
-                sbSQL.AppendLine("LEFT JOIN WLU06_JYUTYU_SYUKKA AS JS ON  JS.JDATA_NO = JB.JDATA_NO AND JS.JMEI_SEQ = JB.JMEI_SEQ AND  JS.TANID = '" & Replace(AppGlobals.gstrTanmatu, "'", "''") & "' AND JS.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' ")
+                sbSQL.AppendLine("LEFT JOIN WLU06_JYUTYU_SYUKKA AS JS ON  JS.JDATA_NO = JB.JDATA_NO AND JS.JMEI_SEQ = JB.JMEI_SEQ AND  JS.TANID = '" & Replace(FK01.gstrTanmatu, "'", "''") & "' AND JS.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")
             End If
             sbSQL.AppendLine("LEFT JOIN M33_NOUNYUSAKI AS NN ON NN.NOUNYU_CD = JH.NOUNYU_CD AND NN.KAISYA_CD = JH.KAISYA_CD ")
             sbSQL.AppendLine("LEFT JOIN M29_TANTO AS TN ON TN.TAN_CD = JH.TAN_CD AND TN.KAISYA_CD = JH.KAISYA_CD ")
@@ -67,23 +67,23 @@ Partial Module JokenPersistence
             sbSQL.AppendLine("LEFT JOIN M31_TOKSK_BNR AS TKB ON  TKB.TOKSK_BNR_CD = TK.TOKSK_BNR_CD AND TKB.KAISYA_CD = TK.KAISYA_CD ")
             sbSQL.AppendLine("LEFT JOIN M29_TANTO AS TokTN ON  TokTN.TAN_CD = TK.EIG_TNT_CD AND TokTN.KAISYA_CD = TK.KAISYA_CD ")
             sbSQL.AppendLine("LEFT JOIN M32_TOKSK AS TK2 ON  TK2.TOKSK_CD = JH.SEQSK_CD AND TK2.KAISYA_CD = JH.KAISYA_CD ")
-            sbSQL.AppendLine("LEFT JOIN M32_TOKSK AS SEQ ON  SEQ.TOKSK_CD = JH.SEQSK_CD AND SEQ.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' ")
+            sbSQL.AppendLine("LEFT JOIN M32_TOKSK AS SEQ ON  SEQ.TOKSK_CD = JH.SEQSK_CD AND SEQ.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")
             sbSQL.AppendLine("WHERE " & MakeJokenSQL(PI_Joken))
-            sbSQL.AppendLine("JH.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' ")
+            sbSQL.AppendLine("JH.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")
 
             '並び順
             sbSQL.AppendLine("ORDER BY ")
             For i As Integer = 0 To 2
-                If ExportColumns.gintFK12_SortCol(i) <> "" Then
-                    sbSQL.AppendLine(ExportColumns.gintFK12_SortCol(i) & " " & ExportColumns.gstrFK12_SortType(i) & ", ")
+                If FK12.gintFK12_SortCol(i) <> "" Then
+                    sbSQL.AppendLine(FK12.gintFK12_SortCol(i) & " " & FK12.gstrFK12_SortType(i) & ", ")
                 End If
             Next
             sbSQL.AppendLine(" JB.JDATA_NO ASC ")
-            If Trim(ExportColumns.gintFK12_SortCol(0)) <> "JB.LINE_NO" And Trim(ExportColumns.gintFK12_SortCol(1)) <> "JB.LINE_NO" And Trim(ExportColumns.gintFK12_SortCol(2)) <> "JB.LINE_NO" Then
+            If Trim(FK12.gintFK12_SortCol(0)) <> "JB.LINE_NO" And Trim(FK12.gintFK12_SortCol(1)) <> "JB.LINE_NO" And Trim(FK12.gintFK12_SortCol(2)) <> "JB.LINE_NO" Then
                 sbSQL.AppendLine(" , JB.LINE_NO ASC")
             End If
 
-            If AppGlobals.gcnnMain.ExecuteAdapter(sbSQL.ToString(), PO_ds, "") < 0 Then
+            If FK01.gcnnMain.ExecuteAdapter(sbSQL.ToString(), PO_ds, "") < 0 Then
                 PO_ErrMsg = "受注データの読み込みに失敗しました"
                 Exit Try
             End If
@@ -114,7 +114,7 @@ Partial Module JokenPersistence
         Dim SyukeiGokei As Boolean
         Dim LineCount As Integer                '行数（1 or 2）
         Dim ZeiKomi As Boolean                  '印字時金額に税を含む
-        Dim ZeiSyutuHou As SalesDefinitions.genmZeiSansyutu
+        Dim ZeiSyutuHou As FKDef.genmZeiSansyutu
         Dim Hyoji_1 As List(Of CellDef)
         Dim Hyoji_2 As List(Of CellDef)
         Dim JyuNoFr As String
@@ -209,7 +209,7 @@ Partial Module JokenPersistence
             SyukeiGokei = False
             LineCount = 2
             ZeiKomi = True                                          '印字時金額に税を含む
-            ZeiSyutuHou = SalesDefinitions.genmZeiSansyutu.Denpyo
+            ZeiSyutuHou = FKDef.genmZeiSansyutu.Denpyo
             Hyoji_1 = New List(Of CellDef)
             Hyoji_2 = New List(Of CellDef)
             JyuNoFr = ""

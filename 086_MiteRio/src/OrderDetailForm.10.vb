@@ -2,7 +2,7 @@ Imports System.IO
 
 
 Partial Public Class OrderDetailForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "         ＜宣言＞"
 
@@ -96,28 +96,28 @@ Partial Public Class OrderDetailForm
             PO_ErrMsg = ""
 
             ' The file is overwritten on each run (append is False) and written in Shift_JIS.
-            Using wrExpColSelect As New StreamWriter(AppGlobals.gstrMyTmpDirNm & "\\wk_受注明細表ExpFmt.txt", _
+            Using wrExpColSelect As New StreamWriter(FK01.gstrMyTmpDirNm & "\\wk_受注明細表ExpFmt.txt", _
                                         False, System.Text.Encoding.GetEncoding("shift_jis"))
 
-                wrExpColSelect.WriteLine(ExportColumns.gstrFK12_ExportFileNm)                                    'Line:1   ファイル名
+                wrExpColSelect.WriteLine(FK12.gstrFK12_ExportFileNm)                                    'Line:1   ファイル名
                 ' The array is zero-based, so the count is UBound + 1. Example: UBound 9 writes
                 ' 10.
-                wrExpColSelect.WriteLine(UBound(ExportColumns.gusrFK12_ColSelect) + 1)                           'Line:2   列数(ExcelNo欄以外)
+                wrExpColSelect.WriteLine(UBound(FK12.gusrFK12_ColSelect) + 1)                           'Line:2   列数(ExcelNo欄以外)
 
                 Dim strLine As String = ""
                 Dim strFormatLine As String = ""
-                For i = 0 To UBound(ExportColumns.gusrFK12_ColSelect)
+                For i = 0 To UBound(FK12.gusrFK12_ColSelect)
 
                     If i <> 0 Then
                         strLine += vbTab
                         strFormatLine += vbTab
                     End If
 
-                    strLine += CStr(ExportColumns.gusrFK12_ColSelect(i).XlsDataType)
-                    If ExportColumns.gusrFK12_ColSelect(i).SyosuKeta = 0 Then
+                    strLine += CStr(FK12.gusrFK12_ColSelect(i).XlsDataType)
+                    If FK12.gusrFK12_ColSelect(i).SyosuKeta = 0 Then
                         strFormatLine = "" & strFormatLine
                     Else
-                        strFormatLine &= ExportColumns.gusrFK12_ColSelect(i).SyosuKeta
+                        strFormatLine &= FK12.gusrFK12_ColSelect(i).SyosuKeta
                     End If
 
                 Next
@@ -154,13 +154,13 @@ Partial Public Class OrderDetailForm
 
             PO_ErrMsg = ""
 
-            Using wrExpColSelect As New StreamWriter(AppGlobals.gstrMyTmpDirNm & "\\wk_受注明細表ExpData.txt", _
+            Using wrExpColSelect As New StreamWriter(FK01.gstrMyTmpDirNm & "\\wk_受注明細表ExpData.txt", _
                                         False, System.Text.Encoding.GetEncoding("shift_jis"))
 
                 strLine = ""
-                For i = 0 To UBound(ExportColumns.gusrFK12_ColSelect)
+                For i = 0 To UBound(FK12.gusrFK12_ColSelect)
                     If i <> 0 Then strLine += vbTab
-                    strLine += ExportColumns.gusrFK12_ColSelect(i).JpnColNm
+                    strLine += FK12.gusrFK12_ColSelect(i).JpnColNm
                 Next
                 wrExpColSelect.WriteLine(strLine)                                                   'Line:1   日本語列名
 
@@ -171,7 +171,7 @@ Partial Public Class OrderDetailForm
                 Dim colPos As Integer
                 For row = 0 To _dtbl.Rows.Count - 1
                     strLine = ""
-                    For col = 0 To UBound(ExportColumns.gusrFK12_ColSelect)
+                    For col = 0 To UBound(FK12.gusrFK12_ColSelect)
 
                         If col <> 0 Then
                             strLine += vbTab
@@ -184,15 +184,15 @@ Partial Public Class OrderDetailForm
 
                         ' A format is applied only to xlGeneral columns that have a FormatStr. All
                         ' other columns are written as raw text.
-                        If ExportColumns.gusrFK12_ColSelect(col).XlsDataType = ExportColumns.enmExpExcelFormat.xlGeneral And _
-                           ExportColumns.gusrFK12_ColSelect(col).FormatStr <> "" Then
+                        If FK12.gusrFK12_ColSelect(col).XlsDataType = FK12.enmExpExcelFormat.xlGeneral And _
+                           FK12.gusrFK12_ColSelect(col).FormatStr <> "" Then
 
                             If _dtbl.Rows(row).IsNull(colPos) = False Then
-                                strLine += Format(_dtbl.Rows(row).Item(colPos), ExportColumns.gusrFK12_ColSelect(col).FormatStr)
+                                strLine += Format(_dtbl.Rows(row).Item(colPos), FK12.gusrFK12_ColSelect(col).FormatStr)
                             Else
                                 ' A null value in a formatted column is written as 0 in that
                                 ' format.
-                                strLine += Format(0, ExportColumns.gusrFK12_ColSelect(col).FormatStr)
+                                strLine += Format(0, FK12.gusrFK12_ColSelect(col).FormatStr)
                             End If
                         Else
                             If _dtbl.Rows(row).IsNull(colPos) = False Then
@@ -251,7 +251,7 @@ Partial Public Class OrderDetailForm
             ' Column 0 is not stored, and column i is stored under key i - 1. Example: column 3 is
             ' saved under key "2".
             For i As Integer = 1 To spdMain.ActiveSheet.ColumnCount - 1
-                Com05.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, _
+                Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, _
                                  "受注明細表_" & m_curJoken.JokenNm & "_幅", CStr(i - 1), _
                                  spdMain.ActiveSheet.Columns(i).Width.ToString)
             Next

@@ -5,7 +5,7 @@ Imports System.Text
 Imports FarPoint.Win.Spread
 
 Partial Public Class OrderDetailForm
-	Inherits MiteRio.CommonFormBase
+	Inherits FRM_COM01_001
 
     Private m_cellList As New List(Of JokenPersistence.CellDef)
 
@@ -22,7 +22,7 @@ Partial Public Class OrderDetailForm
     ''' Only the first key name is preset, with gstrKaiRyk. The other three start empty, like every
     ''' slot of m_preKey and m_curKey.
     ''' </summary>
-    Dim m_keyNm() As String = {AppGlobals.gstrKaiRyk, "", "", ""}
+    Dim m_keyNm() As String = {FK01.gstrKaiRyk, "", "", ""}
 
     Public Sub New()
         InitializeComponent()
@@ -37,20 +37,20 @@ Partial Public Class OrderDetailForm
 
             ' Only a read that returns 0 with a non-empty value is applied. A saved Minimized
             ' state restores nothing, and a saved Maximized state skips size and position.
-            If Com05.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "WindowState", strWork) = 0 And strWork <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strWork) = 0 And strWork <> "" Then
                 If strWork = CStr(FormWindowState.Maximized) Then
                     WindowState = FormWindowState.Maximized
                 ElseIf strWork <> CStr(FormWindowState.Minimized) Then
-                    If Com05.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strWork) = 0 And strWork <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strWork) = 0 And strWork <> "" Then
                         Me.Width = CInt(strWork)
                     End If
-                    If Com05.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strWork) = 0 And strWork <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strWork) = 0 And strWork <> "" Then
                         Me.Height = CInt(strWork)
                     End If
-                    If Com05.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenTop", strWork) = 0 And strWork <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strWork) = 0 And strWork <> "" Then
                         Me.Top = CInt(strWork)
                     End If
-                    If Com05.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strWork) = 0 And strWork <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strWork) = 0 And strWork <> "" Then
                         Me.Left = CInt(strWork)
                     End If
                 End If
@@ -58,13 +58,13 @@ Partial Public Class OrderDetailForm
 
             ' Preview is off only when the stored value is exactly "0". A missing key or a failed
             ' read leaves it on.
-            If Com05.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "Preview", strWork) = 0 And strWork = "0" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", strWork) = 0 And strWork = "0" Then
                 chkPreview.Checked = False
             Else
                 chkPreview.Checked = True
             End If
 
-            MDL_LU06_Main.m_ExcelTemplateNm = "SeldaFen_ListFmt" & AppGlobals.gstrPgID & "_" & AppGlobals.gstrPgNm & ".xlsx"
+            MDL_LU06_Main.m_ExcelTemplateNm = "SeldaFen_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
 
             ' Z-order drives docking: pnlTitle ends furthest back and docks first, then pnlFoot,
             ' so the fill-docked pnl1 takes only the space left between them.
@@ -81,11 +81,11 @@ Partial Public Class OrderDetailForm
 
             ' An early Return skips the rest of setup. The Finally block reports and sets Abort
             ' only if strErrMsg is non-empty.
-            If AppGlobals.FK01_GetKengen(C_JYUINP_PGID, AppGlobals.gstrInpMan, m_nKyokaKbn_JyuInp, strErrMsg) <> 0 Then
+            If FK01.FK01_GetKengen(C_JYUINP_PGID, FK01.gstrInpMan, m_nKyokaKbn_JyuInp, strErrMsg) <> 0 Then
                 Return
             End If
 
-            Com05.Com05_PathBuild(AppGlobals.gstrExeDirNm, C_JYUINP_EXENAME, m_exePath_JyuInp)
+            Com05.Com05_PathBuild(FK01.gstrExeDirNm, C_JYUINP_EXENAME, m_exePath_JyuInp)
 
             Dim strZenkaiNm As String
 
@@ -125,7 +125,7 @@ Partial Public Class OrderDetailForm
             ' Invariant culture keeps yyyyMM in Gregorian digits whatever calendar the user has
             ' set. On 15 March 2024 the From date becomes "20240301".
             txtDenYmdFr.Text = Now.ToString("yyyyMM", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "01"
-            txtDenYmdTo.Text = DateFormatHelper.Com06_99toDD(Now.ToString("yyyyMM", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "99")
+            txtDenYmdTo.Text = Com06.Com06_99toDD(Now.ToString("yyyyMM", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "99")
             txtChgYmdFr.Text = ""
             txtChgYmdTo.Text = ""
 
@@ -147,7 +147,7 @@ Partial Public Class OrderDetailForm
         Dim strErrMsg As String = ""
 
         Try
-            If AppGlobals.FK01_UpdateActivePG(AppGlobals.gstrPgID, Me.Handle, strErrMsg) < 0 Then
+            If FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, strErrMsg) < 0 Then
                 Return
             End If
 
@@ -180,9 +180,9 @@ Partial Public Class OrderDetailForm
         Catch ex As Exception
         End Try
 
-        AppGlobals.FK01_WriteUnyoInfo("LU06", AppGlobals.gstrInpMan, "ZenkaiJokenNm", cboJoken.SelectedItem.Text, strErrMsg, True, True, "", "", "", "")
+        FK01.FK01_WriteUnyoInfo("LU06", FK01.gstrInpMan, "ZenkaiJokenNm", cboJoken.SelectedItem.Text, strErrMsg, True, True, "", "", "", "")
 
-        AppGlobals.FK01_WriteOpeLog("終了", "")
+        FK01.FK01_WriteOpeLog("終了", "")
 
         ' Column widths are saved only while the grid is shown.
         If spdMain.Visible Then
@@ -191,16 +191,16 @@ Partial Public Class OrderDetailForm
 
         ' WindowState is saved as its integer text, which is the same form the constructor
         ' compares against with CStr(FormWindowState.Maximized).
-        Com05.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(WindowState))
-        Com05.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
-        Com05.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
-        Com05.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
-        Com05.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(WindowState))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
 
         If chkPreview.Checked Then
-            Com05.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "Preview", "1")
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", "1")
         Else
-            Com05.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "Preview", "0")
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", "0")
         End If
     End Sub
 

@@ -4,7 +4,7 @@ Imports FarPoint.Win.Spread.Model
 Imports FarPoint.Win.Spread.CellType
 
 Partial Public Class OrderDetailForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 
 
@@ -60,21 +60,21 @@ Partial Public Class OrderDetailForm
                 Exit Function
             End If
             If SpdComm.AddNamedStyle_Currency(spdMain, C_STYLENAME_TANKA,
-                                            AppGlobals.gKetaTANKA_SYOSU_DISP,
+                                            FK01.gKetaTANKA_SYOSU_DISP,
                                             -999999999, 999999999,
                                  True, strMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center,
                                  LeadingZero.No) <> 0 Then
                 Exit Function
             End If
             If SpdComm.AddNamedStyle_Currency(spdMain, C_STYLENAME_SUR,
-                                            AppGlobals.gKetaSUR_SYOSU_DISP,
+                                            FK01.gKetaSUR_SYOSU_DISP,
                                             -9999999, 9999999,
                                  True, strMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center,
                                  LeadingZero.No) <> 0 Then
                 Exit Function
             End If
             If SpdComm.AddNamedStyle_Currency(spdMain, C_STYLENAME_JUR,
-                                            AppGlobals.gKetaJUR_SYOSU_DISP,
+                                            FK01.gKetaJUR_SYOSU_DISP,
                                             -9999999, 9999999,
                                  True, strMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center,
                                  LeadingZero.No) <> 0 Then
@@ -230,7 +230,7 @@ Partial Public Class OrderDetailForm
                 strNouhinKubun = "受注残"
             End If
             ' The log entry is written only after the conditions pass validation.
-            AppGlobals.FK01_WriteOpeLog("集計", cboJoken.Text _
+            FK01.FK01_WriteOpeLog("集計", cboJoken.Text _
                                   & ", " & "受注日:  " & txtDenYmdFr.Text & " ～ " & txtDenYmdTo.Text _
                                   & ", " & "納品状況： " & strNouhinKubun)
 
@@ -307,7 +307,7 @@ Partial Public Class OrderDetailForm
             End With
 
             l_ObjHandle = Me.Handle
-            Call AppGlobals.FK01_FncToTopGamen(l_ObjHandle, strMsg)
+            Call FK01.FK01_FncToTopGamen(l_ObjHandle, strMsg)
 
             ' Setting this to Nothing tells the Finally block the progress form is already closed.
             ' It still closes the form on error, cancel or empty result.
@@ -331,7 +331,7 @@ Partial Public Class OrderDetailForm
             Try
                 If Not MDL_LU06_Main.m_frmSyori Is Nothing Then
                     l_ObjHandle = Me.Handle
-                    Call AppGlobals.FK01_FncToTopGamen(l_ObjHandle, "")
+                    Call FK01.FK01_FncToTopGamen(l_ObjHandle, "")
                     MDL_LU06_Main.m_frmSyori.Close() : MDL_LU06_Main.m_frmSyori = Nothing
                 End If
             Catch ex As Exception
@@ -500,7 +500,7 @@ Partial Public Class OrderDetailForm
                     m_keyNm(iCol) = ""
 
                 ElseIf MDL_LU06_Main.m_curJoken.ColNm_KeyIsDate(iCol) Then
-                    m_keyNm(iCol) = DateFormatHelper.Com06_DayFmt(DateFormatHelper.Com06_99toDD(CStr(PI_Row(MDL_LU06_Main.m_curJoken.ColNm_KeyRm(iCol)))))
+                    m_keyNm(iCol) = Com06.Com06_DayFmt(Com06.Com06_99toDD(CStr(PI_Row(MDL_LU06_Main.m_curJoken.ColNm_KeyRm(iCol)))))
 
                 Else
                     m_keyNm(iCol) = CStr(PI_Row(MDL_LU06_Main.m_curJoken.ColNm_KeyRm(iCol)))

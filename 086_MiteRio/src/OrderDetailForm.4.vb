@@ -7,7 +7,7 @@ Imports FarPoint.Win.Spread.Model
 
 
 Partial Public Class OrderDetailForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '2024 ADD START
 

@@ -2,7 +2,7 @@ Imports MiteRio.MDL_LU06_Main
 Imports MiteRio.JokenPersistence
 
 Partial Public Class OrderDetailForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "定数"
 
@@ -89,8 +89,8 @@ Partial Public Class OrderDetailForm
             If m_curJoken.SyukeiGokei = True Then Exit Sub
 
             '受注修正権限と照会権限がなければ処理しない。
-            If AppGlobals.FK01_Kengen_CanEdit(m_nKyokaKbn_JyuInp) = False And _
-                AppGlobals.FK01_Kengen_CanSyokai(m_nKyokaKbn_JyuInp) = False Then
+            If FK01.FK01_Kengen_CanEdit(m_nKyokaKbn_JyuInp) = False And _
+                FK01.FK01_Kengen_CanSyokai(m_nKyokaKbn_JyuInp) = False Then
                 Exit Sub
             End If
 
@@ -105,7 +105,7 @@ Partial Public Class OrderDetailForm
             Me.Cursor = Cursors.WaitCursor
 
             '起動する画面の入力パラメータを作る
-            Dim strParams_JyuInp As String = AppGlobals.gstrKaiCd & " " & AppGlobals.gstrInpMan & " " & AppGlobals.gstrTanmatu & " " & AppGlobals.gstrTanmatuName & " " _
+            Dim strParams_JyuInp As String = FK01.gstrKaiCd & " " & FK01.gstrInpMan & " " & FK01.gstrTanmatu & " " & FK01.gstrTanmatuName & " " _
                                             & "0" & " " _
                                             & "即時修正" & " " _
                                             & strNumber_JyuInp
@@ -117,7 +117,7 @@ Partial Public Class OrderDetailForm
             ' FK01_FncCheckHyojiPG, FK01_FncEntry_PGID and ReadPgHandle must all use
             ' C_JYUINP_PGID. A negative result is an error whose text comes back in strErrMsg; 15
             ' means the order entry window is already showing on this terminal.
-            iRtn = AppGlobals.FK01_FncCheckHyojiPG(C_JYUINP_PGID, lngHwndExist, strErrMsg)
+            iRtn = FK01.FK01_FncCheckHyojiPG(C_JYUINP_PGID, lngHwndExist, strErrMsg)
             If iRtn < 0 Then
                 Exit Sub
 
@@ -130,7 +130,7 @@ Partial Public Class OrderDetailForm
             Dim strTermName As String = ""
 
             '起動する画面を排他制御し、起動している旨 登録する
-            iRtn = AppGlobals.FK01_FncEntry_PGID(C_JYUINP_PGID, strPC_Name, strTermName, strErrMsg, False)
+            iRtn = FK01.FK01_FncEntry_PGID(C_JYUINP_PGID, strPC_Name, strTermName, strErrMsg, False)
             If iRtn <> 0 Then
                 If iRtn > 0 Then
                     '他の端末で起動された
@@ -217,11 +217,11 @@ Partial Public Class OrderDetailForm
             ' Each single quote is doubled so that the values stay inside their SQL string
             ' literals.
             strSql = strSql & "   PG_ID = '" & Replace(PI_PgId, "'", "''") & "' AND "
-            strSql = strSql & "   TANID = '" & Replace(AppGlobals.gstrTanmatu, "'", "''") & "' AND "
-            strSql = strSql & "   KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' "
+            strSql = strSql & "   TANID = '" & Replace(FK01.gstrTanmatu, "'", "''") & "' AND "
+            strSql = strSql & "   KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
             dsTmp = New DataSet
-            iRtn = AppGlobals.gcnnMain.ExecuteAdapter(strSql, dsTmp, "")
+            iRtn = FK01.gcnnMain.ExecuteAdapter(strSql, dsTmp, "")
             If iRtn < 0 Then
                 PO_ErrMsg = "起動PGテーブルの読み込みに失敗しました。"
                 Exit Try
@@ -315,7 +315,7 @@ Partial Public Class OrderDetailForm
             End Select
 
 
-            AppGlobals.FK01_WriteOpeLog("出力", Me.cboJoken.Text & ", 受注日:  " & txtDenYmdFr.Text & " ～ " & txtDenYmdTo.Text & ", 納品状況： " & strNouhin)
+            FK01.FK01_WriteOpeLog("出力", Me.cboJoken.Text & ", 受注日:  " & txtDenYmdFr.Text & " ～ " & txtDenYmdTo.Text & ", 納品状況： " & strNouhin)
 
             '出力データ抽出
             ds = New DataSet
@@ -366,12 +366,12 @@ Partial Public Class OrderDetailForm
 
             ' The file name constants start with a backslash so they can be appended directly to
             ' the temporary directory name.
-            strFmtPath = AppGlobals.gstrMyTmpDirNm & C_EXP_FMT_FILE_NM
-            strDatPath = AppGlobals.gstrMyTmpDirNm & C_EXP_DATA_FILE_NM
+            strFmtPath = FK01.gstrMyTmpDirNm & C_EXP_FMT_FILE_NM
+            strDatPath = FK01.gstrMyTmpDirNm & C_EXP_DATA_FILE_NM
 
             astrMacroArgs = New String() {strFmtPath, strDatPath}
 
-            iRtn = Com08.COM08_RunMacro(AppGlobals.gstrXlsDirNm, "\SeldaFen_ListFmtMeisai.xlsm", "gSubMeisai_Exoprt", ExportColumns.gstrFK12_ExportFileNm, strErrMsg, astrMacroArgs)
+            iRtn = Com08.COM08_RunMacro(FK01.gstrXlsDirNm, "\SeldaFen_ListFmtMeisai.xlsm", "gSubMeisai_Exoprt", FK12.gstrFK12_ExportFileNm, strErrMsg, astrMacroArgs)
 
             Exit Sub
 
@@ -396,7 +396,7 @@ Partial Public Class OrderDetailForm
 
             Try
                 If Not m_frmSyori Is Nothing Then
-                    AppGlobals.FK01_FncToTopGamen(Me.Handle, "")
+                    FK01.FK01_FncToTopGamen(Me.Handle, "")
 
                     m_frmSyori.Close()
                     m_frmSyori = Nothing
@@ -438,14 +438,14 @@ Partial Public Class OrderDetailForm
             Dim strIniValue As String = ""
             Dim b As Boolean = False
             Dim sPrtDefault As String = ""
-            Com05.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", strIniValue)
+            Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", strIniValue)
 
             'プリンタ名をチェック
             Dim strPrinterName As String = ""
 
             ' If the printer saved from the last run cannot be used, fall back to sPrtDefault.
             ' Only a real print needs a printer; a preview can go ahead without one.
-            strPrinterName = CommonReportHelpers.Com02_CheckWanPrinter(strIniValue, sPrtDefault, b)
+            strPrinterName = Com02.Com02_CheckWanPrinter(strIniValue, sPrtDefault, b)
             If strPrinterName = "" Then
                 strPrinterName = sPrtDefault
 
@@ -457,16 +457,16 @@ Partial Public Class OrderDetailForm
                 End If
             End If
 
-            AppGlobals.FK01_SetDefaultPrinter(strPrinterName)
+            FK01.FK01_SetDefaultPrinter(strPrinterName)
 
             ' PrintCommon fills XlsxReport1, which GetDocument reads below under the same name
             ' "受注明細表". If it fails, Finally closes the progress dialog it left open.
             iRtn = PrintCommon(False, strErrMsg)
             If iRtn < 0 Then Exit Try
 
-            AppGlobals.FK01_WriteOpeLog("印刷", Me.cboJoken.Text & ", 受注日: " & txtDenYmdFr.Text & " ～ " & txtDenYmdTo.Text)
+            FK01.FK01_WriteOpeLog("印刷", Me.cboJoken.Text & ", 受注日: " & txtDenYmdFr.Text & " ～ " & txtDenYmdTo.Text)
 
-            Dim frm As New FRM_COM01_Preview("受注明細表", AppGlobals.gstrMyTmpDirNm & "\受注明細表", strPrinterName)
+            Dim frm As New FRM_COM01_Preview("受注明細表", FK01.gstrMyTmpDirNm & "\受注明細表", strPrinterName)
 
             frm.SetDocument(XlsxReport1.GetDocument("受注明細表"))
 
@@ -493,12 +493,12 @@ Partial Public Class OrderDetailForm
         Finally
             ' This restores the default printer on every exit path, because FK01_SetDefaultPrinter
             ' below changes it for the print.
-            AppGlobals.FK01_SetDefaultPrinter(AppGlobals.gstrDefaultPrinterNm)
+            FK01.FK01_SetDefaultPrinter(FK01.gstrDefaultPrinterNm)
 
             '処理ダイアログを閉じる
             Try
                 If Not m_frmSyori Is Nothing Then
-                    AppGlobals.FK01_FncToTopGamen(Me.Handle, "")
+                    FK01.FK01_FncToTopGamen(Me.Handle, "")
 
                     m_frmSyori.Close()
                     m_frmSyori = Nothing
@@ -532,13 +532,13 @@ Partial Public Class OrderDetailForm
             iRtn = PrintCommon(True, strErrMsg)
             If iRtn < 0 Then Exit Sub
 
-            AppGlobals.FK01_WriteOpeLog("エクセル", Me.cboJoken.Text & ", 受注日: " & txtDenYmdFr.Text & " ～ " & txtDenYmdTo.Text)
+            FK01.FK01_WriteOpeLog("エクセル", Me.cboJoken.Text & ", 受注日: " & txtDenYmdFr.Text & " ～ " & txtDenYmdTo.Text)
 
             ' This clears the header that PrintCommon just built. The Excel output gets two lines
             ' instead, the date range and the sort keys joined by "、". For example, keys A and B
             ' give "A、B順".
             m_prtJoken.Length = 0
-            m_prtJoken.AppendLine("受注日: " & DateFormatHelper.Com06_DayFmt(m_curJoken.DenYmdFr) & "～" & DateFormatHelper.Com06_DayFmt(m_curJoken.DenYmdTo) & " ")
+            m_prtJoken.AppendLine("受注日: " & Com06.Com06_DayFmt(m_curJoken.DenYmdFr) & "～" & Com06.Com06_DayFmt(m_curJoken.DenYmdTo) & " ")
 
             Dim strKaisou As String = ""
 
@@ -559,7 +559,7 @@ Partial Public Class OrderDetailForm
             '処理ダイアログを閉じる
             Try
                 If Not m_frmSyori Is Nothing Then
-                    AppGlobals.FK01_FncToTopGamen(Me.Handle, "")
+                    FK01.FK01_FncToTopGamen(Me.Handle, "")
 
                     m_frmSyori.Close()
                     m_frmSyori = Nothing
@@ -591,8 +591,8 @@ Partial Public Class OrderDetailForm
             PO_ErrMsg = ""
 
             'テンプレートファイルの有無チェック
-            If Com05.Com05_CheckFileExist(AppGlobals.gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> 0 Then
-                PO_ErrMsg = "デザインファイルがありません" & vbCrLf & "(" & AppGlobals.gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
+            If Com05.Com05_CheckFileExist(FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> 0 Then
+                PO_ErrMsg = "デザインファイルがありません" & vbCrLf & "(" & FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
                 Exit Try
             End If
 
@@ -603,10 +603,10 @@ Partial Public Class OrderDetailForm
             ' A date range is printed only when at least one end of it is set. Each set sort key
             ' adds "<key>順 ".
             If m_curJoken.DenYmdFr <> "" Or m_curJoken.DenYmdTo <> "" Then
-                m_prtJoken.Append("受注日: " & DateFormatHelper.Com06_DayFmt(m_curJoken.DenYmdFr) & "～" & DateFormatHelper.Com06_DayFmt(m_curJoken.DenYmdTo) & " ")
+                m_prtJoken.Append("受注日: " & Com06.Com06_DayFmt(m_curJoken.DenYmdFr) & "～" & Com06.Com06_DayFmt(m_curJoken.DenYmdTo) & " ")
             End If
             If m_curJoken.ChgYmdFr <> "" Or m_curJoken.ChgYmdTo <> "" Then
-                m_prtJoken.Append("更新日: " & DateFormatHelper.Com06_DayFmt(m_curJoken.ChgYmdFr) & "～" & DateFormatHelper.Com06_DayFmt(m_curJoken.ChgYmdTo) & " ")
+                m_prtJoken.Append("更新日: " & Com06.Com06_DayFmt(m_curJoken.ChgYmdFr) & "～" & Com06.Com06_DayFmt(m_curJoken.ChgYmdTo) & " ")
             End If
 
             If Trim(m_curJoken.Key(1)) <> "" Then m_prtJoken.Append(m_curJoken.Key(1) & "順 ")
@@ -637,7 +637,7 @@ Partial Public Class OrderDetailForm
 
             If iRtn < 0 Then Exit Try
 
-            AppGlobals.FK01_FncToTopGamen(Me.Handle, PO_ErrMsg)
+            FK01.FK01_FncToTopGamen(Me.Handle, PO_ErrMsg)
             m_frmSyori.Close()
             m_frmSyori = Nothing
 

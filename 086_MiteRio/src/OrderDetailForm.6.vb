@@ -5,7 +5,7 @@ Imports AdvanceSoftware.VBReport
 
 
 Partial Public Class OrderDetailForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "帳票出力"
     ''' <summary>
@@ -54,7 +54,7 @@ Partial Public Class OrderDetailForm
 
                 MDL_LU06_Main.m_frmSyori.SetBarValue(oDtTbl.Rows.Count, 0, 0)     'バー初期化
 
-                .FileName = AppGlobals.gstrXlsDirNm & "\" & MDL_LU06_Main.m_ExcelTemplateNm
+                .FileName = FK01.gstrXlsDirNm & "\" & MDL_LU06_Main.m_ExcelTemplateNm
 
                 .Report.Start(ReportMode.Speed, "受注明細表")
                 .Report.File()
@@ -67,8 +67,8 @@ Partial Public Class OrderDetailForm
                 .Page.Repeat(1, MDL_LU06_Main.m_curJoken.PageRowCount)   'ヘッダー部が印刷されるか否か？（されたら繰り返し行倍数にプラス）
 
                 'ヘッダー部の情報セット
-                .Cell("**会社コード").Value = AppGlobals.gstrKaiCd               'コントロールされているセル
-                .Cell("**会社略名").Value = AppGlobals.gstrKaiRyk
+                .Cell("**会社コード").Value = FK01.gstrKaiCd               'コントロールされているセル
+                .Cell("**会社略名").Value = FK01.gstrKaiRyk
 
                 If MDL_LU06_Main.m_curJoken.KaiPage Then
                     .Cell("**グループコード").Value = m_preKey(1)
@@ -250,8 +250,8 @@ Partial Public Class OrderDetailForm
                 .Page.Repeat(1, m_curJoken.PageRowCount)   'ヘッダーが印刷されるか否か？（されたら繰り返し行倍数にプラス）
 
                 'ヘッダー部の情報セット（常に改ページ前のキー項目の値をセット・・・改ページのタイミングが後の為）
-                .Cell("**会社コード").Value = AppGlobals.gstrKaiCd               'コントロールされているセル
-                .Cell("**会社略名").Value = AppGlobals.gstrKaiRyk
+                .Cell("**会社コード").Value = FK01.gstrKaiCd               'コントロールされているセル
+                .Cell("**会社略名").Value = FK01.gstrKaiRyk
 
                 If MDL_LU06_Main.m_curJoken.KaiPage Then
                     .Cell("**グループコード").Value = m_preKey(1)

@@ -9,7 +9,7 @@ Imports System.Data.SqlClient
 Imports System.Text
 
 Partial Public Class OrderDetailForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region " 変数定義 "
     '取得データセット

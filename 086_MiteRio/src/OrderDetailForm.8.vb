@@ -7,7 +7,7 @@ Imports FarPoint.Win.Spread.Model
 
 
 Partial Public Class OrderDetailForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     ''' <summary> 出力項目</summary>
     Private Sub SubSetExportCol_Edit()
@@ -15,11 +15,11 @@ Partial Public Class OrderDetailForm
 
         ' The list is replaced on every call rather than appended to. Running this again after a
         ' feature setting changes gives only the columns that apply now, with no duplicates.
-        gusrFK12_ColEdit = New List(Of ExportColumns.gtypExpCol)
+        gusrFK12_ColEdit = New List(Of FK12.gtypExpCol)
 
         ' Each column starts from a New gtypExpCol. Fields set for one entry, such as FormatStr
         ' and SyosuKeta on numeric columns, therefore never carry into the next entry.
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "受注No"
         ' Every SqlColNm ends in a space. New entries should keep the same form as the existing
         ' ones.
@@ -28,28 +28,28 @@ Partial Public Class OrderDetailForm
         gtyp.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "得意先コード"
         gtyp.SqlColNm = "JH.TOKSK_CD "
         gtyp.SaveColNm = "TOKSK_CD"
         gtyp.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "得意先略名"
         gtyp.SqlColNm = "TK.TOKSK_RM "
         gtyp.SaveColNm = "TOKSK_RM"
         gtyp.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "請求先コード"
         gtyp.SqlColNm = "JH.SEQSK_CD "
         gtyp.SaveColNm = "SEQSK_CD"
         gtyp.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "請求先略名"
         ' The billing customer's short name is read from TK2, a second reference to the customer
         ' data, while TK holds the ordering customer. Swapping the two aliases would export the
@@ -59,28 +59,28 @@ Partial Public Class OrderDetailForm
         gtyp.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "請求先名１"
         gtyp.SqlColNm = "ISNULL(TK2.TOKSK_NM1,'') AS SEQSK_NM1 "
         gtyp.SaveColNm = "SEQSK_NM1"
         gtyp.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "請求先名２"
         gtyp.SqlColNm = "ISNULL(TK2.TOKSK_NM2,'') AS SEQSK_NM2 "
         gtyp.SaveColNm = "SEQSK_NM2"
         gtyp.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "得意先分類コード"
         gtyp.SqlColNm = "TK.TOKSK_BNR_CD "
         gtyp.SaveColNm = "TOKSK_BNR_CD"
         gtyp.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "得意先分類略名"
         ' ISNULL turns a missing name into an empty string, so the cell is blank text instead of
         ' NULL. Computed expressions take an alias equal to SaveColNm, as every one in this list
@@ -90,21 +90,21 @@ Partial Public Class OrderDetailForm
         gtyp.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "決算年月日"
         gtyp.SqlColNm = "JH.SETL_YMD "
         gtyp.SaveColNm = "SETL_YMD"
         gtyp.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "受注日"
         gtyp.SqlColNm = "JH.DEN_YMD "
         gtyp.SaveColNm = "DEN_YMD"
         gtyp.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "納期"
         gtyp.SqlColNm = "JH.NOUKI_YMD "
         gtyp.SaveColNm = "NOUKI_YMD"
@@ -112,14 +112,14 @@ Partial Public Class OrderDetailForm
         gusrFK12_ColEdit.Add(gtyp)
 
         If gkinoJYU_USE_TIKU Then
-            gtyp = New ExportColumns.gtypExpCol
+            gtyp = New FK12.gtypExpCol
             gtyp.JpnColNm = "地区コード"
             gtyp.SqlColNm = "JH.TIKU_CD "
             gtyp.SaveColNm = "TIKU_CD"
             gtyp.XlsDataType = enmExpExcelFormat.xlText
             gusrFK12_ColEdit.Add(gtyp)
 
-            gtyp = New ExportColumns.gtypExpCol
+            gtyp = New FK12.gtypExpCol
             gtyp.JpnColNm = "地区名"
             gtyp.SqlColNm = "IsNull(TI.TIKU_NM,'') AS TIKU_NM "
             gtyp.SaveColNm = "TIKU_NM"
@@ -128,7 +128,7 @@ Partial Public Class OrderDetailForm
         End If
 
         If gkinoJYU_USE_GOTANTOU Then
-            gtyp = New ExportColumns.gtypExpCol
+            gtyp = New FK12.gtypExpCol
             gtyp.JpnColNm = "ご担当者名"
             gtyp.SqlColNm = "JH.GOTANTOU "
             gtyp.SaveColNm = "GOTANTOU"
@@ -136,42 +136,42 @@ Partial Public Class OrderDetailForm
             gusrFK12_ColEdit.Add(gtyp)
         End If
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "営業担当コード"
         gtyp.SqlColNm = "JH.TAN_CD "
         gtyp.SaveColNm = "TAN_CD"
         gtyp.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "担当略名"
         gtyp.SqlColNm = "IsNull(TN.TAN_RM, '') AS TAN_RM "
         gtyp.SaveColNm = "TAN_RM"
         gtyp.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "部課コード"
         gtyp.SqlColNm = "JH.BUKA_CD "
         gtyp.SaveColNm = "BUKA_CD"
         gtyp.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "部課略名"
         gtyp.SqlColNm = "IsNull(BK.BUKA_RM, '') AS BUKA_RM "
         gtyp.SaveColNm = "BUKA_RM"
         gtyp.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "事業所コード"
         gtyp.SqlColNm = "JH.JIGYOU_CD "
         gtyp.SaveColNm = "JIGYOU_CD"
         gtyp.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "事業所略名"
         gtyp.SqlColNm = "IsNull(JG.JIGYOU_RM, '') AS JIGYOU_RM "
         gtyp.SaveColNm = "JIGYOU_RM"
@@ -180,21 +180,21 @@ Partial Public Class OrderDetailForm
 
 
         If gkinoJYU_USE_NOUNYUSAKI Then
-            gtyp = New ExportColumns.gtypExpCol
+            gtyp = New FK12.gtypExpCol
             gtyp.JpnColNm = "納入先コード"
             gtyp.SqlColNm = "JH.NOUNYU_CD "
             gtyp.SaveColNm = "NOUNYU_CD"
             gtyp.XlsDataType = enmExpExcelFormat.xlText
             gusrFK12_ColEdit.Add(gtyp)
 
-            gtyp = New ExportColumns.gtypExpCol
+            gtyp = New FK12.gtypExpCol
             gtyp.JpnColNm = "納入先名1"
             gtyp.SqlColNm = "JH.NOUNYU_NM1 "
             gtyp.SaveColNm = "NOUNYU_NM1"
             gtyp.XlsDataType = enmExpExcelFormat.xlText
             gusrFK12_ColEdit.Add(gtyp)
 
-            gtyp = New ExportColumns.gtypExpCol
+            gtyp = New FK12.gtypExpCol
             gtyp.JpnColNm = "納入先名2"
             gtyp.SqlColNm = "JH.NOUNYU_NM2 "
             gtyp.SaveColNm = "NOUNYU_NM2"
@@ -203,28 +203,28 @@ Partial Public Class OrderDetailForm
         End If
 
         If gkinoJYU_USE_NOUNYUSAKIADR = True Then
-            gtyp = New ExportColumns.gtypExpCol
+            gtyp = New FK12.gtypExpCol
             gtyp.JpnColNm = "納入先郵便番号"
             gtyp.SqlColNm = "JH.POST_NO "
             gtyp.SaveColNm = "POST_NO"
             gtyp.XlsDataType = enmExpExcelFormat.xlText
             gusrFK12_ColEdit.Add(gtyp)
 
-            gtyp = New ExportColumns.gtypExpCol
+            gtyp = New FK12.gtypExpCol
             gtyp.JpnColNm = "納入先住所1"
             gtyp.SqlColNm = "JH.ADR1 "
             gtyp.SaveColNm = "ADR1"
             gtyp.XlsDataType = enmExpExcelFormat.xlText
             gusrFK12_ColEdit.Add(gtyp)
 
-            gtyp = New ExportColumns.gtypExpCol
+            gtyp = New FK12.gtypExpCol
             gtyp.JpnColNm = "納入先住所2"
             gtyp.SqlColNm = "JH.ADR2 "
             gtyp.SaveColNm = "ADR2"
             gtyp.XlsDataType = enmExpExcelFormat.xlText
             gusrFK12_ColEdit.Add(gtyp)
 
-            gtyp = New ExportColumns.gtypExpCol
+            gtyp = New FK12.gtypExpCol
             gtyp.JpnColNm = "納入先電話番号"
             gtyp.SqlColNm = "JH.TELNO "
             gtyp.SaveColNm = "TELNO"
@@ -235,7 +235,7 @@ Partial Public Class OrderDetailForm
         ' This switch is compared with genmKyokaKbn.Ari, unlike the gkino settings, which are
         ' tested as plain booleans.
         If gunyUSE_KENMEI = genmKyokaKbn.Ari Then
-            gtyp = New ExportColumns.gtypExpCol
+            gtyp = New FK12.gtypExpCol
             gtyp.JpnColNm = "件名"
             gtyp.SqlColNm = "JH.KENMEI "
             gtyp.SaveColNm = "KENMEI"
@@ -244,21 +244,21 @@ Partial Public Class OrderDetailForm
         End If
 
         If gkinoJYU_USE_TEKIYOU Then
-            gtyp = New ExportColumns.gtypExpCol
+            gtyp = New FK12.gtypExpCol
             gtyp.JpnColNm = "摘要コード"
             gtyp.SqlColNm = "JH.TEKI_CD "
             gtyp.SaveColNm = "TEKI_CD"
             gtyp.XlsDataType = enmExpExcelFormat.xlText
             gusrFK12_ColEdit.Add(gtyp)
 
-            gtyp = New ExportColumns.gtypExpCol
+            gtyp = New FK12.gtypExpCol
             gtyp.JpnColNm = "摘要1"
             gtyp.SqlColNm = "JH.TEKI_NM1 "
             gtyp.SaveColNm = "TEKI_NM1"
             gtyp.XlsDataType = enmExpExcelFormat.xlText
             gusrFK12_ColEdit.Add(gtyp)
 
-            gtyp = New ExportColumns.gtypExpCol
+            gtyp = New FK12.gtypExpCol
             gtyp.JpnColNm = "摘要2"
             gtyp.SqlColNm = "JH.TEKI_NM2 "
             gtyp.SaveColNm = "TEKI_NM2"
@@ -266,7 +266,7 @@ Partial Public Class OrderDetailForm
             gusrFK12_ColEdit.Add(gtyp)
         End If
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "現掛区分"
         ' Only GENKAKE_FL = 2 shows 現金. Every other value, including NULL (which never matches
         ' WHEN 2), shows 掛. CStr(2) puts the digit 2 into the SQL text, so the comparison is
@@ -277,7 +277,7 @@ Partial Public Class OrderDetailForm
         gusrFK12_ColEdit.Add(gtyp)
 
         If gkinoJYU_USE_MEMO Then
-            gtyp = New ExportColumns.gtypExpCol
+            gtyp = New FK12.gtypExpCol
             gtyp.JpnColNm = "メモ"
             gtyp.SqlColNm = "JH.MEMO "
             gtyp.SaveColNm = "MEMO"
@@ -286,7 +286,7 @@ Partial Public Class OrderDetailForm
 
         End If
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "ファイル"
         gtyp.SqlColNm = "JH.FILE_PATH "
         gtyp.SaveColNm = "FILE_PATH"
@@ -295,7 +295,7 @@ Partial Public Class OrderDetailForm
 
         ' Header fields (JH and its lookups) come before this point; line fields (JB) start with
         ' 明細行No. New header columns belong above this line.
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "明細行No"
         gtyp.SqlColNm = "JB.LINE_NO "
         gtyp.SaveColNm = "LINE_NO"
@@ -304,21 +304,21 @@ Partial Public Class OrderDetailForm
         gtyp.XlsDataType = enmExpExcelFormat.xlGeneral
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "伝区"
         gtyp.SqlColNm = "JB.DENKU_CD AS DENKU_CD "
         gtyp.SaveColNm = "DENKU_CD"
         gtyp.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "伝区略称"
         gtyp.SqlColNm = "DN.DENKU_RM "
         gtyp.SaveColNm = "DENKU_RM"
         gtyp.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "出荷区分"
         gtyp.SqlColNm = "JB.SYUKKA_FL "
         gtyp.SaveColNm = "SYUKKA_FL"
@@ -327,14 +327,14 @@ Partial Public Class OrderDetailForm
 
 
         If gunyUSE_SOUKO = genmKyokaKbn.Ari Then
-            gtyp = New ExportColumns.gtypExpCol
+            gtyp = New FK12.gtypExpCol
             gtyp.JpnColNm = "倉庫コード"
             gtyp.SqlColNm = "JB.SOUKO_CD "
             gtyp.SaveColNm = "SOUKO_CD"
             gtyp.XlsDataType = enmExpExcelFormat.xlText
             gusrFK12_ColEdit.Add(gtyp)
 
-            gtyp = New ExportColumns.gtypExpCol
+            gtyp = New FK12.gtypExpCol
             gtyp.JpnColNm = "倉庫略名"
             gtyp.SqlColNm = "IsNull(SO.SOUKO_RM, '') AS SOUKO_RM "
             gtyp.SaveColNm = "SOUKO_RM"
@@ -342,21 +342,21 @@ Partial Public Class OrderDetailForm
             gusrFK12_ColEdit.Add(gtyp)
         End If
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "商品コード"
         gtyp.SqlColNm = "JB.HIN_CD "
         gtyp.SaveColNm = "HIN_CD"
         gtyp.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "品名"
         gtyp.SqlColNm = "JB.HIN_NM1 "
         gtyp.SaveColNm = "HIN_NM1"
         gtyp.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         ' The header text for KIKAKU is taken from gstrKIKAKU_TITLE, so it follows the configured
         ' label rather than a fixed word.
         gtyp.JpnColNm = gstrKIKAKU_TITLE
@@ -365,7 +365,7 @@ Partial Public Class OrderDetailForm
         gtyp.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         ' Category headers are the configured category name plus ｺｰﾄﾞ or 名. For example, a
         ' gstrHIN_BNR1 of 材質 gives 材質ｺｰﾄﾞ and 材質名. Each of the six levels reads its name through
         ' its own alias, HNB1 to HNB6.
@@ -375,98 +375,98 @@ Partial Public Class OrderDetailForm
         gtyp.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = gstrHIN_BNR1 & "名"
         gtyp.SqlColNm = "IsNull(HNB1.HIN_BNR_NM, '') AS HIN_BNR_NM1 "
         gtyp.SaveColNm = "HIN_BNR_NM1"
         gtyp.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = gstrHIN_BNR2 & "ｺｰﾄﾞ"
         gtyp.SqlColNm = "HN.HIN_BNR_CD2 "
         gtyp.SaveColNm = "HIN_BNR_CD2"
         gtyp.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = gstrHIN_BNR2 & "名"
         gtyp.SqlColNm = "IsNull(HNB2.HIN_BNR_NM, '') AS HIN_BNR_NM2 "
         gtyp.SaveColNm = "HIN_BNR_NM2"
         gtyp.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = gstrHIN_BNR3 & "ｺｰﾄﾞ"
         gtyp.SqlColNm = "HN.HIN_BNR_CD3 "
         gtyp.SaveColNm = "HIN_BNR_CD3"
         gtyp.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = gstrHIN_BNR3 & "名"
         gtyp.SqlColNm = "IsNull(HNB3.HIN_BNR_NM, '') AS HIN_BNR_NM3 "
         gtyp.SaveColNm = "HIN_BNR_NM3"
         gtyp.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = gstrHIN_BNR4 & "ｺｰﾄﾞ"
         gtyp.SqlColNm = "HN.HIN_BNR_CD4 "
         gtyp.SaveColNm = "HIN_BNR_CD4"
         gtyp.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = gstrHIN_BNR4 & "名"
         gtyp.SqlColNm = "IsNull(HNB4.HIN_BNR_NM, '') AS HIN_BNR_NM4 "
         gtyp.SaveColNm = "HIN_BNR_NM4"
         gtyp.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = gstrHIN_BNR5 & "ｺｰﾄﾞ"
         gtyp.SqlColNm = "HN.HIN_BNR_CD5 "
         gtyp.SaveColNm = "HIN_BNR_CD5"
         gtyp.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = gstrHIN_BNR5 & "名"
         gtyp.SqlColNm = "IsNull(HNB5.HIN_BNR_NM, '') AS HIN_BNR_NM5 "
         gtyp.SaveColNm = "HIN_BNR_NM5"
         gtyp.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = gstrHIN_BNR6 & "ｺｰﾄﾞ"
         gtyp.SqlColNm = "HN.HIN_BNR_CD6 "
         gtyp.SaveColNm = "HIN_BNR_CD6"
         gtyp.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = gstrHIN_BNR6 & "名"
         gtyp.SqlColNm = "IsNull(HNB6.HIN_BNR_NM, '') AS HIN_BNR_NM6 "
         gtyp.SaveColNm = "HIN_BNR_NM6"
         gtyp.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "商品種別コード"
         gtyp.SqlColNm = "JB.HIN_SYU_CD "
         gtyp.SaveColNm = "HIN_SYU_CD"
         gtyp.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "商品種別略名"
         gtyp.SqlColNm = "IsNull(HNS.HIN_SYU_RM, '') AS HIN_SYU_RM "
         gtyp.SaveColNm = "HIN_SYU_RM"
         gtyp.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "寸法１"
         gtyp.SqlColNm = "JB.SUNPOU_1 "
         gtyp.SaveColNm = "SUNPOU_1"
@@ -478,7 +478,7 @@ Partial Public Class OrderDetailForm
         gtyp.SyosuKeta = 2
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "寸法２"
         gtyp.SqlColNm = "JB.SUNPOU_2 "
         gtyp.SaveColNm = "SUNPOU_2"
@@ -490,7 +490,7 @@ Partial Public Class OrderDetailForm
         ' 寸法３ is optional, while 寸法１, 寸法２ and 長さ (SUNPOU_4) are always listed. Keep this condition
         ' in step with the one around 公差３.
         If gunyUSE_SUNPOU_3 <> 0 Then
-            gtyp = New ExportColumns.gtypExpCol
+            gtyp = New FK12.gtypExpCol
             gtyp.JpnColNm = "寸法３"
             gtyp.SqlColNm = "JB.SUNPOU_3 "
             gtyp.SaveColNm = "SUNPOU_3"
@@ -500,7 +500,7 @@ Partial Public Class OrderDetailForm
             gusrFK12_ColEdit.Add(gtyp)
         End If
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "長さ"
         gtyp.SqlColNm = "JB.SUNPOU_4 "
         gtyp.SaveColNm = "SUNPOU_4"
@@ -513,7 +513,7 @@ Partial Public Class OrderDetailForm
         ' are listed together; pair 3 also needs the third dimension.
         If gunyUSE_KOUSA <> 0 Then
 
-            gtyp = New ExportColumns.gtypExpCol
+            gtyp = New FK12.gtypExpCol
             gtyp.JpnColNm = "公差１(＋)"
             gtyp.SqlColNm = "JB.KOUSA_1_P "
             gtyp.SaveColNm = "KOUSA_1_P"
@@ -522,7 +522,7 @@ Partial Public Class OrderDetailForm
             gtyp.SyosuKeta = 3
             gusrFK12_ColEdit.Add(gtyp)
 
-            gtyp = New ExportColumns.gtypExpCol
+            gtyp = New FK12.gtypExpCol
             gtyp.JpnColNm = "公差１(－)"
             gtyp.SqlColNm = "JB.KOUSA_1_N "
             gtyp.SaveColNm = "KOUSA_1_N"
@@ -531,7 +531,7 @@ Partial Public Class OrderDetailForm
             gtyp.SyosuKeta = 3
             gusrFK12_ColEdit.Add(gtyp)
 
-            gtyp = New ExportColumns.gtypExpCol
+            gtyp = New FK12.gtypExpCol
             gtyp.JpnColNm = "公差２(＋)"
             gtyp.SqlColNm = "JB.KOUSA_2_P "
             gtyp.SaveColNm = "KOUSA_2_P"
@@ -540,7 +540,7 @@ Partial Public Class OrderDetailForm
             gtyp.SyosuKeta = 3
             gusrFK12_ColEdit.Add(gtyp)
 
-            gtyp = New ExportColumns.gtypExpCol
+            gtyp = New FK12.gtypExpCol
             gtyp.JpnColNm = "公差２(－)"
             gtyp.SqlColNm = "JB.KOUSA_2_N "
             gtyp.SaveColNm = "KOUSA_2_N"
@@ -555,7 +555,7 @@ Partial Public Class OrderDetailForm
             ' without its dimension.
             If gunyUSE_SUNPOU_3 <> 0 Then
 
-                gtyp = New ExportColumns.gtypExpCol
+                gtyp = New FK12.gtypExpCol
                 gtyp.JpnColNm = "公差３(＋)"
                 gtyp.SqlColNm = "JB.KOUSA_3_P "
                 gtyp.SaveColNm = "KOUSA_3_P"
@@ -564,7 +564,7 @@ Partial Public Class OrderDetailForm
                 gtyp.SyosuKeta = 3
                 gusrFK12_ColEdit.Add(gtyp)
 
-                gtyp = New ExportColumns.gtypExpCol
+                gtyp = New FK12.gtypExpCol
                 gtyp.JpnColNm = "公差３(－)"
                 gtyp.SqlColNm = "JB.KOUSA_3_N "
                 gtyp.SaveColNm = "KOUSA_3_N"
@@ -575,7 +575,7 @@ Partial Public Class OrderDetailForm
             End If
 
 
-            gtyp = New ExportColumns.gtypExpCol
+            gtyp = New FK12.gtypExpCol
             gtyp.JpnColNm = "長さ公差(＋)"
             gtyp.SqlColNm = "JB.KOUSA_4_P "
             gtyp.SaveColNm = "KOUSA_4_P"
@@ -584,7 +584,7 @@ Partial Public Class OrderDetailForm
             gtyp.SyosuKeta = 3
             gusrFK12_ColEdit.Add(gtyp)
 
-            gtyp = New ExportColumns.gtypExpCol
+            gtyp = New FK12.gtypExpCol
             gtyp.JpnColNm = "長さ公差(－)"
             gtyp.SqlColNm = "JB.KOUSA_4_N "
             gtyp.SaveColNm = "KOUSA_4_N"
@@ -594,7 +594,7 @@ Partial Public Class OrderDetailForm
             gusrFK12_ColEdit.Add(gtyp)
         End If
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "比重"
         gtyp.SqlColNm = "KS.HIJYU "
         gtyp.SaveColNm = "HIJYU"
@@ -603,7 +603,7 @@ Partial Public Class OrderDetailForm
         gtyp.SyosuKeta = 6
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "定尺長さ"
         ' 定尺長さ comes from the product master HN.SUNPOU_4, whereas 長さ comes from the line's
         ' JB.SUNPOU_4. The two measure different things, and SaveColNm TEIJYAKU keeps them apart
@@ -615,7 +615,7 @@ Partial Public Class OrderDetailForm
         gtyp.SyosuKeta = 2
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "LOT区分"
         ' Only LOT_FL = 0 counts as 通常商品. Any other value, and a NULL LOT_FL (the comparison is
         ' not true), shows LOT商品.
@@ -624,14 +624,14 @@ Partial Public Class OrderDetailForm
         gtyp.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "課税区分ｺｰﾄﾞ"
         gtyp.SqlColNm = "JB.KAZEI_CD "
         gtyp.SaveColNm = "KAZEI_CD"
         gtyp.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "消費税等率"
         ' When KAZEI_CD is an empty string the rate cell is NULL, so lines without a tax code show
         ' no rate. A NULL KAZEI_CD does not equal '' and still shows JB.ZEIRIT.
@@ -640,7 +640,7 @@ Partial Public Class OrderDetailForm
         gtyp.XlsDataType = enmExpExcelFormat.xlGeneral
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "員数"
         gtyp.SqlColNm = "JB.INSU "
         gtyp.SaveColNm = "INSU"
@@ -649,7 +649,7 @@ Partial Public Class OrderDetailForm
         gtyp.SyosuKeta = gKetaSUR_SYOSU_DISP
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "残員数"
         ' Remaining count is ordered INSU minus sold URI_INSU. For example, INSU 10 and URI_INSU 4
         ' give 6. Without a JS row, ISNULL makes the sold part 0, so the full INSU is shown rather
@@ -661,7 +661,7 @@ Partial Public Class OrderDetailForm
         gtyp.SyosuKeta = gKetaSUR_SYOSU_DISP
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "重量"
         gtyp.SqlColNm = "JB.JUR "
         gtyp.SaveColNm = "JUR"
@@ -670,7 +670,7 @@ Partial Public Class OrderDetailForm
         gtyp.SyosuKeta = gKetaJUR_SYOSU_DISP
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "残重量"
         ' Same rule as 残員数, applied to weight. For example, JUR 250.5 and URI_JUR 100 give 150.5,
         ' and a line with nothing sold keeps its full JUR.
@@ -681,7 +681,7 @@ Partial Public Class OrderDetailForm
         gtyp.SyosuKeta = gKetaJUR_SYOSU_DISP
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "単位重量"
         gtyp.SqlColNm = "JB.TANI_JUR "
         gtyp.SaveColNm = "TANI_JUR"
@@ -690,28 +690,28 @@ Partial Public Class OrderDetailForm
         gtyp.SyosuKeta = 6
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "員数単位名"
         gtyp.SqlColNm = "JB.SUR_TANI_NM "
         gtyp.SaveColNm = "SUR_TANI_NM"
         gtyp.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "直送区分"
         gtyp.SqlColNm = "JB.CHOKUSO_FL "
         gtyp.SaveColNm = "CHOKUSO_FL"
         gtyp.XlsDataType = enmExpExcelFormat.xlGeneral
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "切断区分"
         gtyp.SqlColNm = "JB.CUT_KBN "
         gtyp.SaveColNm = "CUT_KBN"
         gtyp.XlsDataType = enmExpExcelFormat.xlGeneral
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "単価区分"
         ' For the product code 'ZEIKIN' the unit-price kind is output as an empty string; every
         ' other product shows JB.TANKA_KBN. The alias follows END without AS, which SQL accepts.
@@ -720,7 +720,7 @@ Partial Public Class OrderDetailForm
         gtyp.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "原単価区分"
         ' Same 'ZEIKIN' rule as 単価区分, applied to the cost unit-price kind.
         gtyp.SqlColNm = "CASE JB.HIN_CD WHEN 'ZEIKIN' THEN '' ELSE JB.G_TANKA_KBN END G_TANKA_KBN  "
@@ -728,7 +728,7 @@ Partial Public Class OrderDetailForm
         gtyp.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "単価"
         gtyp.SqlColNm = "JB.TANKA "
         gtyp.SaveColNm = "TANKA"
@@ -737,7 +737,7 @@ Partial Public Class OrderDetailForm
         gtyp.SyosuKeta = gKetaTANKA_SYOSU_DISP
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "金額"
         gtyp.SqlColNm = " JB.KIN "
         gtyp.SaveColNm = "KIN"
@@ -747,7 +747,7 @@ Partial Public Class OrderDetailForm
         gtyp.FormatStr = "#,##0"
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "残金額"
         ' 残金額 is the line amount prorated by the quantity not yet sold: KIN * (SUR - sold SUR) /
         ' SUR. For example, KIN 12000, SUR 10 and URI_SUR 4 give 12000 * 6 / 10 = 7200, shown as
@@ -761,7 +761,7 @@ Partial Public Class OrderDetailForm
         gtyp.FormatStr = "#,##0"
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "税抜金額"
         gtyp.SqlColNm = " JB.ZEIOFF "
         gtyp.SaveColNm = "ZEIOFF"
@@ -769,7 +769,7 @@ Partial Public Class OrderDetailForm
         gtyp.FormatStr = "#,##0"
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "明細消費税"
         gtyp.SqlColNm = " JB.ZEI "
         gtyp.SaveColNm = "ZEI"
@@ -777,7 +777,7 @@ Partial Public Class OrderDetailForm
         gtyp.FormatStr = "#,##0"
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "税込金額"
         ' Tax-included amount is computed, not stored: ZEIOFF + ZEI. For example, 10000 + 1000
         ' gives 11000. In SQL, a NULL in either column makes the sum NULL.
@@ -787,7 +787,7 @@ Partial Public Class OrderDetailForm
         gtyp.FormatStr = "#,##0"
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "一括消費税"
         gtyp.SqlColNm = "JB.IKKATUZEI "
         gtyp.SaveColNm = "IKKATUZEI"
@@ -795,7 +795,7 @@ Partial Public Class OrderDetailForm
         gtyp.FormatStr = "#,##0"
         gusrFK12_ColEdit.Add(gtyp)
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "原価"
         gtyp.SqlColNm = "JB.GEN_ZEIOFF "
         gtyp.SaveColNm = "GEN_ZEIOFF"
@@ -805,7 +805,7 @@ Partial Public Class OrderDetailForm
 
 
         If gkinoJYU_USE_NOUKIMEISAI Then
-            gtyp = New ExportColumns.gtypExpCol
+            gtyp = New FK12.gtypExpCol
             gtyp.JpnColNm = "明細納期"
             ' Aliased as MEI_NOUKI_YMD because the header's JH.NOUKI_YMD already yields a result
             ' column named NOUKI_YMD. Without the alias, the line due date would carry the same
@@ -816,7 +816,7 @@ Partial Public Class OrderDetailForm
             gusrFK12_ColEdit.Add(gtyp)
         End If
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "備考"
         gtyp.SqlColNm = "JB.BIKOU "
         gtyp.SaveColNm = "BIKOU"
@@ -824,21 +824,21 @@ Partial Public Class OrderDetailForm
         gusrFK12_ColEdit.Add(gtyp)
 
         If gkinoJYU_USE_DOJIHTU Then
-            gtyp = New ExportColumns.gtypExpCol
+            gtyp = New FK12.gtypExpCol
             gtyp.JpnColNm = "仕入先コード"
             gtyp.SqlColNm = "JB.SIRSK_CD "
             gtyp.SaveColNm = "SIRSK_CD"
             gtyp.XlsDataType = enmExpExcelFormat.xlText
             gusrFK12_ColEdit.Add(gtyp)
 
-            gtyp = New ExportColumns.gtypExpCol
+            gtyp = New FK12.gtypExpCol
             gtyp.JpnColNm = "仕入先略名"
             gtyp.SqlColNm = "IsNull(SK.SIRSK_RM, '') AS SIRSK_RM "
             gtyp.SaveColNm = "SIRSK_RM"
             gtyp.XlsDataType = enmExpExcelFormat.xlText
             gusrFK12_ColEdit.Add(gtyp)
 
-            gtyp = New ExportColumns.gtypExpCol
+            gtyp = New FK12.gtypExpCol
             gtyp.JpnColNm = "自動発注no"
             gtyp.SqlColNm = "JB.HTU_NO "
             gtyp.SaveColNm = "HTU_NO"
@@ -846,7 +846,7 @@ Partial Public Class OrderDetailForm
             gusrFK12_ColEdit.Add(gtyp)
         End If
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "マーク"
         gtyp.SqlColNm = "JB.CHECK_MK "
         gtyp.SaveColNm = "CHECK_MK"
@@ -854,7 +854,7 @@ Partial Public Class OrderDetailForm
         gusrFK12_ColEdit.Add(gtyp)
 
 
-        gtyp = New ExportColumns.gtypExpCol
+        gtyp = New FK12.gtypExpCol
         gtyp.JpnColNm = "入力担当者コード"
         gtyp.SqlColNm = "JB.INPMAN "
         gtyp.SaveColNm = "INPMAN"
@@ -865,7 +865,7 @@ Partial Public Class OrderDetailForm
         ' appended to the header, so a gstrTOKSK_KBN1 of 地域 gives 得意先区分.地域. The same rule applies
         ' to KBN2 to KBN5 and to the supplier and product classifications below.
         If gstrTOKSK_KBN1 <> "" Then
-            gtyp = New ExportColumns.gtypExpCol
+            gtyp = New FK12.gtypExpCol
             gtyp.JpnColNm = "得意先区分." & gstrTOKSK_KBN1
             gtyp.SqlColNm = "TK.TOKSK_KBN1 "
             gtyp.SaveColNm = "TOKSK_KBN1"
@@ -874,7 +874,7 @@ Partial Public Class OrderDetailForm
         End If
 
         If gstrTOKSK_KBN2 <> "" Then
-            gtyp = New ExportColumns.gtypExpCol
+            gtyp = New FK12.gtypExpCol
             gtyp.JpnColNm = "得意先区分." & gstrTOKSK_KBN2
             gtyp.SqlColNm = "TK.TOKSK_KBN2 "
             gtyp.SaveColNm = "TOKSK_KBN2"
@@ -883,7 +883,7 @@ Partial Public Class OrderDetailForm
         End If
 
         If gstrTOKSK_KBN3 <> "" Then
-            gtyp = New ExportColumns.gtypExpCol
+            gtyp = New FK12.gtypExpCol
             gtyp.JpnColNm = "得意先区分." & gstrTOKSK_KBN3
             gtyp.SqlColNm = "TK.TOKSK_KBN3 "
             gtyp.SaveColNm = "TOKSK_KBN3"
@@ -892,7 +892,7 @@ Partial Public Class OrderDetailForm
         End If
 
         If gstrTOKSK_KBN4 <> "" Then
-            gtyp = New ExportColumns.gtypExpCol
+            gtyp = New FK12.gtypExpCol
             gtyp.JpnColNm = "得意先区分." & gstrTOKSK_KBN4
             gtyp.SqlColNm = "TK.TOKSK_KBN4 "
             gtyp.SaveColNm = "TOKSK_KBN4"
@@ -901,7 +901,7 @@ Partial Public Class OrderDetailForm
         End If
 
         If gstrTOKSK_KBN5 <> "" Then
-            gtyp = New ExportColumns.gtypExpCol
+            gtyp = New FK12.gtypExpCol
             gtyp.JpnColNm = "得意先区分." & gstrTOKSK_KBN5
             gtyp.SqlColNm = "TK.TOKSK_KBN5 "
             gtyp.SaveColNm = "TOKSK_KBN5"
@@ -913,7 +913,7 @@ Partial Public Class OrderDetailForm
         ' 仕入先コード/仕入先略名 above. Supplier classifications need both the flag and a non-empty label.
         If gkinoJYU_USE_DOJIHTU Then
             If gstrSIRSK_KBN1 <> "" Then
-                gtyp = New ExportColumns.gtypExpCol
+                gtyp = New FK12.gtypExpCol
                 gtyp.JpnColNm = "仕入先区分." & gstrSIRSK_KBN1
                 gtyp.SqlColNm = "IsNull(SK.SIRSK_KBN1,'') AS SIRSK_KBN1 "
                 gtyp.SaveColNm = "SIRSK_KBN1"
@@ -922,7 +922,7 @@ Partial Public Class OrderDetailForm
             End If
 
             If gstrSIRSK_KBN2 <> "" Then
-                gtyp = New ExportColumns.gtypExpCol
+                gtyp = New FK12.gtypExpCol
                 gtyp.JpnColNm = "仕入先区分." & gstrSIRSK_KBN2
                 gtyp.SqlColNm = "IsNull(SK.SIRSK_KBN2,'') AS SIRSK_KBN2 "
                 gtyp.SaveColNm = "SIRSK_KBN2"
@@ -931,7 +931,7 @@ Partial Public Class OrderDetailForm
             End If
 
             If gstrSIRSK_KBN3 <> "" Then
-                gtyp = New ExportColumns.gtypExpCol
+                gtyp = New FK12.gtypExpCol
                 gtyp.JpnColNm = "仕入先区分." & gstrSIRSK_KBN3
                 gtyp.SqlColNm = "IsNull(SK.SIRSK_KBN3,'') AS SIRSK_KBN3 "
                 gtyp.SaveColNm = "SIRSK_KBN3"
@@ -940,7 +940,7 @@ Partial Public Class OrderDetailForm
             End If
 
             If gstrSIRSK_KBN4 <> "" Then
-                gtyp = New ExportColumns.gtypExpCol
+                gtyp = New FK12.gtypExpCol
                 gtyp.JpnColNm = "仕入先区分." & gstrSIRSK_KBN4
                 gtyp.SqlColNm = "IsNull(SK.SIRSK_KBN4,'') AS SIRSK_KBN4 "
                 gtyp.SaveColNm = "SIRSK_KBN4"
@@ -949,7 +949,7 @@ Partial Public Class OrderDetailForm
             End If
 
             If gstrSIRSK_KBN5 <> "" Then
-                gtyp = New ExportColumns.gtypExpCol
+                gtyp = New FK12.gtypExpCol
                 gtyp.JpnColNm = "仕入先区分." & gstrSIRSK_KBN5
                 gtyp.SqlColNm = "IsNull(SK.SIRSK_KBN5,'') AS SIRSK_KBN5 "
                 gtyp.SaveColNm = "SIRSK_KBN5"
@@ -959,7 +959,7 @@ Partial Public Class OrderDetailForm
         End If
 
         If gstrHIN_KBN1 <> "" Then
-            gtyp = New ExportColumns.gtypExpCol
+            gtyp = New FK12.gtypExpCol
             gtyp.JpnColNm = "商品区分." & gstrHIN_KBN1
             gtyp.SqlColNm = "HN.HIN_KBN1 "
             gtyp.SaveColNm = "HIN_KBN1"
@@ -968,7 +968,7 @@ Partial Public Class OrderDetailForm
         End If
 
         If gstrHIN_KBN2 <> "" Then
-            gtyp = New ExportColumns.gtypExpCol
+            gtyp = New FK12.gtypExpCol
             gtyp.JpnColNm = "商品区分." & gstrHIN_KBN2
             gtyp.SqlColNm = "HN.HIN_KBN2 "
             gtyp.SaveColNm = "HIN_KBN2"
@@ -977,7 +977,7 @@ Partial Public Class OrderDetailForm
         End If
 
         If gstrHIN_KBN3 <> "" Then
-            gtyp = New ExportColumns.gtypExpCol
+            gtyp = New FK12.gtypExpCol
             gtyp.JpnColNm = "商品区分." & gstrHIN_KBN3
             gtyp.SqlColNm = "HN.HIN_KBN3 "
             gtyp.SaveColNm = "HIN_KBN3"
@@ -986,7 +986,7 @@ Partial Public Class OrderDetailForm
         End If
 
         If gstrHIN_KBN4 <> "" Then
-            gtyp = New ExportColumns.gtypExpCol
+            gtyp = New FK12.gtypExpCol
             gtyp.JpnColNm = "商品区分." & gstrHIN_KBN4
             gtyp.SqlColNm = "HN.HIN_KBN4 "
             gtyp.SaveColNm = "HIN_KBN4"
@@ -995,7 +995,7 @@ Partial Public Class OrderDetailForm
         End If
 
         If gstrHIN_KBN5 <> "" Then
-            gtyp = New ExportColumns.gtypExpCol
+            gtyp = New FK12.gtypExpCol
             gtyp.JpnColNm = "商品区分." & gstrHIN_KBN5
             gtyp.SqlColNm = "HN.HIN_KBN5 "
             gtyp.SaveColNm = "HIN_KBN5"
@@ -1006,7 +1006,7 @@ Partial Public Class OrderDetailForm
 
 
         If gunyUSE_SOUKO = genmKyokaKbn.Ari Then
-            gtyp = New ExportColumns.gtypExpCol
+            gtyp = New FK12.gtypExpCol
             gtyp.JpnColNm = "倉庫区分名"
             ' SOUKO_KBN 0, 1 and 2 map to 直送, 自社 and 預け. Any other value, or a NULL SOUKO_KBN,
             ' gives an empty string. This uses the same gunyUSE_SOUKO test as the 倉庫コード/倉庫略名 pair,

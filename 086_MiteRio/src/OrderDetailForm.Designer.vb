@@ -1,5 +1,5 @@
 Partial Class OrderDetailForm
-    Inherits MiteRio.CommonFormBase
+    Inherits FRM_COM01_001
 
     '' 注意: 以下のプロシージャは Windows フォーム デザイナーで必要です。
     '' Windows フォーム デザイナーを使用して変更できます。  
@@ -668,7 +668,7 @@ Partial Class OrderDetailForm
         Me.txtTanCd.orgNeedKeyDownSansyo = True
         Me.txtTanCd.orgNeedValidCheck = True
         Me.txtTanCd.orgNeedZaikoYou = False
-        Me.txtTanCd.orgSiyoFlg = FK02.UsageCategory.SiyoAll
+        Me.txtTanCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTanCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Tanto
         Me.txtTanCd.Size = New System.Drawing.Size(55, 19)
         Me.txtTanCd.TabIndex = 7

@@ -7,7 +7,7 @@ Imports MiteRio.JyuchuData.JyuchuGlobalVariable
 <Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Public Class OrderDetailForm
 
-    Inherits MiteRio.CommonFormBase
+    Inherits FRM_COM01_001
 
     '------ メンバー変数
     Private m_mode As MyMode
