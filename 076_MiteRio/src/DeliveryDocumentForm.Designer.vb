@@ -743,7 +743,7 @@ Partial Class DeliveryDocumentForm
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(7.0!, 13.0!)
         Me.ClientSize = New System.Drawing.Size(792, 566)
-        Me.Name = "DeliveryDocumentForm"
+        Me.Name = "FRM_DL11_001"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
         Me.pnlFoot.ResumeLayout(False)
         Me.pnlTitle.ResumeLayout(False)

@@ -582,6 +582,8 @@ Public Class OpeningStockForm
             spdMaster.ActiveSheet.Cells(ii, enmCol.DelBtn).Value = 1
             SetLineBackColor(ii)
         Next
+        ' Marked lines carry the change flag, so F5 is enabled as for a click on one delete box.
+        If spdMaster.ActiveSheet.RowCount > 1 Then SubChangeMode(MyMode.KakuteiChangeed)
     End Sub
 
     Private Sub btnAllDelClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAllDelClear.Click
@@ -598,7 +600,7 @@ Public Class OpeningStockForm
 #End Region
 
 #Region "テキストボックスイベント処理"
-    Private Sub txtItiranCd_DoubleClick(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub txtItiranCd_DoubleClick(ByVal sender As Object, ByVal e As EventArgs) Handles txtItiranCd.DoubleClick
 
         SubF8Syori()
 

@@ -64,7 +64,7 @@ Partial Public Class OrderDetailForm
                 chkPreview.Checked = True
             End If
 
-            MDL_LU06_Main.m_ExcelTemplateNm = "SeldaFen_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
+            MDL_LU06_Main.m_ExcelTemplateNm = "FkHb_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
 
             ' Z-order drives docking: pnlTitle ends furthest back and docks first, then pnlFoot,
             ' so the fill-docked pnl1 takes only the space left between them.

@@ -371,7 +371,7 @@ Partial Public Class OrderDetailForm
 
             astrMacroArgs = New String() {strFmtPath, strDatPath}
 
-            iRtn = Com08.COM08_RunMacro(FK01.gstrXlsDirNm, "\SeldaFen_ListFmtMeisai.xlsm", "gSubMeisai_Exoprt", FK12.gstrFK12_ExportFileNm, strErrMsg, astrMacroArgs)
+            iRtn = Com08.COM08_RunMacro(FK01.gstrXlsDirNm, "\FkHb_ListFmtMeisai.xlsm", "gSubMeisai_Exoprt", FK12.gstrFK12_ExportFileNm, strErrMsg, astrMacroArgs)
 
             Exit Sub
 

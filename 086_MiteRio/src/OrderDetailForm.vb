@@ -93,7 +93,7 @@ Partial Public Class OrderDetailForm
     Private Const C_JYUINP_PGID As String = "D06"
 
     '受注入力実行ファイル名
-    Private Const C_JYUINP_EXENAME As String = "SeldaFen_D06.exe"
+    Private Const C_JYUINP_EXENAME As String = "FkHb_D06.exe"
 
     '定型CSVのフォーマットファイル名
     Private Const C_EXP_FMT_FILE_NM As String = "\wk_受注明細表ExpFmt.txt"
