@@ -1,0 +1,43 @@
+Imports Xunit
+
+''' <summary>
+''' LZ63 切断明細表: 切断データの抽出(CutDetailReport.GetData、画面と同じ呼び方: m_curJoken を渡す)
+''' </summary>
+Public Class LZ63Tests
+    Implements IDisposable
+
+    Public Sub New()
+        ProgramRunner.InitFK01()
+        Cleanup()
+        FK01.gcnnMain.RunSql("INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM) VALUES ('0001', 'Z63', N'テスト切断')")
+        FK01.gcnnMain.RunSql("INSERT INTO D63_CUT (KAISYA_CD, DATA_NO, MEI_SEQ, DEN_NO, DEN_YMD, JYU_NO, DENKU_CD, INSU, GENKA) VALUES " &
+                             "('0001', 996311, 1, 996311, '20980102', 'TLZ63B', 'Z63', 1, 100), " &
+                             "('0001', 996312, 1, 996312, '20980103', 'TLZ63A', 'Z63', 2, 200), " &
+                             "('0001', 996313, 1, 996313, '20980105', 'TLZ63A', 'Z63', 4, 400)")
+        MDL_LZ63_Main.m_curJoken.Initialize()
+    End Sub
+
+    Private Sub Cleanup()
+        FK01.gcnnMain.RunSql("DELETE FROM D63_CUT WHERE KAISYA_CD = '0001' AND DATA_NO BETWEEN 996311 AND 996313")
+        FK01.gcnnMain.RunSql("DELETE FROM C06_DENKU WHERE KAISYA_CD = '0001' AND DENKU_CD = 'Z63'")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Cleanup()
+    End Sub
+
+    <Fact>
+    Public Sub Cut_lines_of_the_date_range_come_sorted_and_keyed_by_order_number()
+        MDL_LZ63_Main.m_curJoken.DenYmdFr = "20980101"
+        MDL_LZ63_Main.m_curJoken.DenYmdTo = "20980104"
+        MDL_LZ63_Main.m_curJoken.Key(1) = "受注No"
+        Dim ds As New DataSet
+        Dim msg As String = ""
+        Assert.True(CutDetailReport.GetData(MDL_LZ63_Main.m_curJoken, ds, msg) = 0, msg)
+        Assert.Equal(New Integer() {996312, 996311}, ds.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) CInt(r("DATA_NO"))).ToArray())
+        '小計は受注№ごとに切る
+        Assert.Equal("JYU_NO", MDL_LZ63_Main.m_curJoken.ColNm_Key(1))
+        Assert.Equal("テスト切断", CStr(ds.Tables(0).Rows(0)("DENKU_RM")).Trim)
+    End Sub
+
+End Class
