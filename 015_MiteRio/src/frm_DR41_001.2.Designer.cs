@@ -459,9 +459,9 @@ namespace MiteRio
                     return iRet;
                 }
 
-                // 最終要素が挿入ログ 且つ 実トランに該当データがある場合
-                // 挿入は結果から削除しなくてはならない
-                if (m_Rireki.Count > 1 && m_Rireki[m_Rireki.Count - 1].LOG_FL == FKDef.genmLogKbn.Insert)
+                // 最終要素が実トランから足した現在データ（LOG_FL = 0）の場合、直前の履歴と同じ内容なら
+                // 足した現在データは結果から削除しなくてはならない
+                if (m_Rireki.Count > 1 && (int)m_Rireki[m_Rireki.Count - 1].LOG_FL == 0)
                 {
                     int lastIdx = m_Rireki.Count - 1;
                     int prevIdx = m_Rireki.Count - 2;
