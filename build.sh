@@ -7,7 +7,7 @@ need=""
 command -v mono >/dev/null 2>&1 || need="$need mono-devel"
 command -v xvfb-run >/dev/null 2>&1 || need="$need xvfb xauth"
 [ -x /usr/lib/postgresql/15/bin/postgres ] || ls /usr/lib/postgresql/*/bin/postgres >/dev/null 2>&1 || need="$need postgresql"
-fc-list 2>/dev/null | grep -qi "noto.*cjk" || need="$need fonts-noto-cjk"
+fc-list 2>/dev/null | grep -qi "ipagothic" || need="$need fonts-ipafont-gothic"
 if [ -n "$need" ]; then
   export DEBIAN_FRONTEND=noninteractive
   apt-get update -qq

@@ -8,6 +8,8 @@ bash stubs/SqlServer/start.sh
 prn_env=$(bash stubs/Printer/start.sh)
 eval "$prn_env"
 export MONO_IOMAP=all
+# the Windows Japanese font names map to IPA Gothic (layout/fonts.conf)
+export FONTCONFIG_FILE="$PWD/layout/fonts.conf"
 # programs start other programs by paths built with backslashes: let Mono find the shared DLLs in Bin
 export MONO_PATH="$PWD/out/Bin"
 args=("${@:-}")

@@ -632,13 +632,25 @@ namespace FarPoint.Win.Spread
         public void AddSelection(int row, int column, int rowCount, int columnCount)
         {
             if (SelectionPolicy == SelectionPolicy.Single || (SelectionPolicy == SelectionPolicy.Range)) selections.Clear();
-            selections.Add(new CellRange(row, column, rowCount, columnCount));
+            var added = new CellRange(row, column, rowCount, columnCount);
+            // the selections are kept with minimal overlap: a range inside another is not kept twice
+            if (selections.Exists(r => RangeContains(r, added))) { Changed(false); return; }
+            selections.RemoveAll(r => RangeContains(added, r));
+            selections.Add(added);
             Changed(false);
         }
         public void RemoveSelection(int row, int column, int rowCount, int columnCount)
         {
-            selections.RemoveAll(r => r.Row == row && r.Column == column && r.RowCount == rowCount && r.ColumnCount == columnCount);
+            var removed = new CellRange(row, column, rowCount, columnCount);
+            selections.RemoveAll(r => RangeContains(removed, r));
             Changed(false);
+        }
+        // row/column -1 stands for all rows/columns
+        static bool RangeContains(CellRange outer, CellRange inner)
+        {
+            bool rows = outer.Row < 0 || (inner.Row >= 0 && inner.Row >= outer.Row && inner.Row + inner.RowCount <= outer.Row + outer.RowCount);
+            bool cols = outer.Column < 0 || (inner.Column >= 0 && inner.Column >= outer.Column && inner.Column + inner.ColumnCount <= outer.Column + outer.ColumnCount);
+            return rows && cols;
         }
         public void ClearSelection() { selections.Clear(); Changed(false); }
         internal bool IsSelected(int row, int col)
