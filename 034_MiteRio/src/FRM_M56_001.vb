@@ -1629,6 +1629,7 @@ btnF9.Enter, btnF10.Enter, btnF11.Enter, btnF12.Enter
                         workKousin.HIN_CD = m_hinCd
                         workKousin.TANKA_KBN = m_tankaKbn
                         workKousin.TO_SUR = CDec(.Cells(rowNo, enmCol.ToSur).Value)
+                        workKousin.INPMAN = FK01.gstrInpMan
 
                         ' URI_TNK_NUKI and CNTER are filled only for inserts and updates. CNTER is
                         ' the value in the column headed 更新回数. Deletes send only the key and

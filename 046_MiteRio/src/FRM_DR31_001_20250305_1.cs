@@ -3,7 +3,6 @@ using System.Data.Common;
 using System.Windows.Forms;
 using Microsoft.VisualBasic.CompilerServices;
 
-using LornefenLib;
 using FarPoint.Win.Spread;
 
 namespace MiteRio

@@ -67,6 +67,8 @@ namespace AdvanceSoftware.VBReport
             set
             {
                 _document = value;
+                // the designers create the viewer disabled; it takes input once it shows a document
+                Enabled = value != null;
                 const float paperWidth = 595f - 56f, paperHeight = 842f - 56f;
                 _slices = value == null ? new System.Collections.Generic.List<PageSlice>() : PageSlice.Split(value.Pages, paperWidth, paperHeight);
                 _index = 0;
