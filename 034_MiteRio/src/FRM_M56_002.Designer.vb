@@ -170,6 +170,7 @@ Partial Class FRM_M56_002
         Me.AutoScaleDimensions = New System.Drawing.SizeF(7.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.FromArgb(CType(CType(240, Byte), Integer), CType(CType(245, Byte), Integer), CType(CType(240, Byte), Integer))
+        Me.CancelButton = Me.btnOK
         Me.ClientSize = New System.Drawing.Size(554, 315)
         Me.Controls.Add(Me.btnText)
         Me.Controls.Add(Me.btnExcel)

@@ -41,9 +41,9 @@ Partial Class FRM_FK31_001
         '
         'btnRef
         '
-        Me.btnRef.Location = New System.Drawing.Point(476, 13)
+        Me.btnRef.Location = New System.Drawing.Point(476, 12)
         Me.btnRef.Name = "btnRef"
-        Me.btnRef.Size = New System.Drawing.Size(60, 23)
+        Me.btnRef.Size = New System.Drawing.Size(66, 26)
         Me.btnRef.TabIndex = 1
         Me.btnRef.Text = "参照"
         '
@@ -74,7 +74,7 @@ Partial Class FRM_FK31_001
         '
         Me.AcceptButton = Me.btnOutput
         Me.CancelButton = Me.btnClose
-        Me.ClientSize = New System.Drawing.Size(550, 118)
+        Me.ClientSize = New System.Drawing.Size(556, 118)
         Me.Controls.Add(Me.lblFilePath)
         Me.Controls.Add(Me.txtFilePath)
         Me.Controls.Add(Me.btnRef)

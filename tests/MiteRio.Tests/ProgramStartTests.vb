@@ -24,6 +24,8 @@ Public Class ProgramStartTests
     <InlineData("F02")>
     <InlineData("DL62")>
     <InlineData("DL21")>
+    <InlineData("MR52")>
+    <InlineData("DL02")>
     Public Sub Program_starts_from_the_menu_and_shows_its_main_form(ByVal PI_PgId As String)
         Using runner As New ProgramRunner(PI_PgId)
             Dim handle As IntPtr = runner.Start()
