@@ -67,7 +67,7 @@ Partial Public Class FRM_LU06_002
             Me.txtKikaku.MaxLength = 20
             Me.txtBikou.MaxLength = 40
 
-            '得意先区分・品区分の名称
+            '得意先区分・品区分・商品分類の名称（商品分類は未設定ならデザイナの文言のまま）
             Me.lblTokskKbnNm1.Text = FK01.gstrTOKSK_KBN1
             Me.lblTokskKbnNm2.Text = FK01.gstrTOKSK_KBN2
             Me.lblTokskKbnNm3.Text = FK01.gstrTOKSK_KBN3
@@ -78,14 +78,12 @@ Partial Public Class FRM_LU06_002
             Me.lblHinKbnNm3.Text = FK01.gstrHIN_KBN3
             Me.lblHinKbnNm4.Text = FK01.gstrHIN_KBN4
             Me.lblHinKbnNm5.Text = FK01.gstrHIN_KBN5
-
-            '商品分類
-            Me.lblHinBnr1.Text = FK01.gstrHIN_BNR1
-            Me.lblHinBnr2.Text = FK01.gstrHIN_BNR2
-            Me.lblHinBnr3.Text = FK01.gstrHIN_BNR3
-            Me.lblHinBnr4.Text = FK01.gstrHIN_BNR4
-            Me.lblHinBnr5.Text = FK01.gstrHIN_BNR5
-            Me.lblHinBnr6.Text = FK01.gstrHIN_BNR6
+            SetKoumokuNm(Me.lblHinBnr1, FK01.gstrHIN_BNR1)
+            SetKoumokuNm(Me.lblHinBnr2, FK01.gstrHIN_BNR2)
+            SetKoumokuNm(Me.lblHinBnr3, FK01.gstrHIN_BNR3)
+            SetKoumokuNm(Me.lblHinBnr4, FK01.gstrHIN_BNR4)
+            SetKoumokuNm(Me.lblHinBnr5, FK01.gstrHIN_BNR5)
+            SetKoumokuNm(Me.lblHinBnr6, FK01.gstrHIN_BNR6)
 
             '納入先
             Me.lblNounyuTitle.Visible = FK01.gkinoJYU_USE_NOUNYUSAKI
@@ -161,6 +159,11 @@ Partial Public Class FRM_LU06_002
             End If
         End Try
 
+    End Sub
+
+    ''' <summary>会社設定の項目名をラベルへ（空のときはそのまま）</summary>
+    Private Sub SetKoumokuNm(ByVal PO_Label As Label, ByVal PI_Nm As String)
+        If Trim(PI_Nm) <> "" Then PO_Label.Text = PI_Nm
     End Sub
 
     ''' <summary>数値入力欄の桁と範囲</summary>

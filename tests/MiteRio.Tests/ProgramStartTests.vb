@@ -26,6 +26,7 @@ Public Class ProgramStartTests
     <InlineData("DL21")>
     <InlineData("MR52")>
     <InlineData("DL02")>
+    <InlineData("DL11")>
     Public Sub Program_starts_from_the_menu_and_shows_its_main_form(ByVal PI_PgId As String)
         Using runner As New ProgramRunner(PI_PgId)
             Dim handle As IntPtr = runner.Start()
