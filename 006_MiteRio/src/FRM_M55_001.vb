@@ -1331,7 +1331,7 @@ Public Class FRM_M55_001
                             End If
                         End If
                     End If
-                    If sirskHinTnkWork.KousinSiji <> MstDef.defKousin.Non Then
+                    If sirskHinTnkWork.KousinSiji <> MstDef.defKousin.Skip Then
 
                         ' The keys come from the values captured when the grid was loaded, not
                         ' from the key controls. Those controls are read only while the grid is

@@ -274,7 +274,7 @@ Public Class FRM_F72_003
                 ' Com01Err.Inv is treated as no data: Err_NoData is returned and PO_ErrMsg stays
                 ' empty, so the constructor shows no message for it.
                 If ComErr = Com01Def.Com01Err.Inv Then
-                    rtn = Com01Def.Com01RTN.Err_NoData
+                    rtn = Com01Def.Com01Err.Inv
                     Exit Try
                 Else
                     PO_ErrMsg = "単価変更履歴の読み込みに失敗しました。"

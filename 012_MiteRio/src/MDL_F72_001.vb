@@ -272,8 +272,9 @@ Module MDL_F72_001
 
         Dim tHinMstUri As New HinMstUri
 
+        Dim wFrmProgRate As FRM_COM09_001 = Nothing
         Try
-            Dim wFrmProgRate As New FRM_COM09_001(PI_OwnerForm, True, {"商品マスタ単価更新"})
+            wFrmProgRate = New FRM_COM09_001(PI_OwnerForm, True, {"商品マスタ単価更新"})
 
             '商品マスタ情報取得
             Select Case GetTaisyoMst_HinUri(PO_ErrMsg)
@@ -441,6 +442,8 @@ Module MDL_F72_001
                       & st.GetMethod().Name
             Exit Try
         Finally
+            '処理中画面を閉じる
+            If wFrmProgRate IsNot Nothing Then wFrmProgRate.Close()
             ' The prefix is added only when a message exists.
             If PO_ErrMsg <> "" Then PO_ErrMsg = ("単価一括変更" & vbCrLf) & PO_ErrMsg
 
@@ -815,8 +818,9 @@ Module MDL_F72_001
 
         Dim tHinMstSir As New HinMstSir
 
+        Dim wFrmProgRate As FRM_COM09_001 = Nothing
         Try
-            Dim wFrmProgRate As New FRM_COM09_001(PI_OwnerForm, True, {"商品マスタ単価更新"})
+            wFrmProgRate = New FRM_COM09_001(PI_OwnerForm, True, {"商品マスタ単価更新"})
 
             '商品マスタ情報取得
             Select Case GetTaisyoMst_HinSir(PO_ErrMsg)
@@ -927,6 +931,8 @@ Module MDL_F72_001
                       & st.GetMethod().Name
             Exit Try
         Finally
+            '処理中画面を閉じる
+            If wFrmProgRate IsNot Nothing Then wFrmProgRate.Close()
             If PO_ErrMsg <> "" Then PO_ErrMsg = ("単価一括変更" & vbCrLf) & PO_ErrMsg
 
             'トランザクション中ならロールバック
@@ -1213,8 +1219,9 @@ Module MDL_F72_001
 
         Dim tKousyuMst As New KousyuMst
 
+        Dim wFrmProgRate As FRM_COM09_001 = Nothing
         Try
-            Dim wFrmProgRate As New FRM_COM09_001(PI_OwnerForm, True, {"商品マスタ単価更新"})
+            wFrmProgRate = New FRM_COM09_001(PI_OwnerForm, True, {"商品マスタ単価更新"})
 
             '鋼種単価マスタ情報取得
             Select Case GetTaisyoMst_Kousyu(PO_ErrMsg)
@@ -1347,6 +1354,8 @@ Module MDL_F72_001
                       & st.GetMethod().Name
             Exit Try
         Finally
+            '処理中画面を閉じる
+            If wFrmProgRate IsNot Nothing Then wFrmProgRate.Close()
             If PO_ErrMsg <> "" Then PO_ErrMsg = ("単価一括変更" & vbCrLf) & PO_ErrMsg
 
             'トランザクション中ならロールバック

@@ -549,7 +549,7 @@ Public Class FRM_LZ31_001
 
             m_ds = New DataSet
 
-            If m_Joken.Tyohyo = MDL_LZ31_001.TyohyoSyu.TanaMae Then
+            If m_Joken.Tyohyo = MDL_LZ31_001.TyohyoSyu.TanaMaeList Then
                 If m_Joken.LotFl = genmLotFl.Normal Then
                     intRtn = GetTanaMae_LotFl_Nomal(m_ds, strErrMsg)    '■■■_t'６０．棚卸前リスト_通常
                     If intRtn < 0 Then Exit Try
@@ -634,7 +634,7 @@ Public Class FRM_LZ31_001
                 ' Visibility is set on sheet 0 before copying, so every copied sheet inherits it.
                 ' The pre-count list hides differences, actual count and remarks (columns 11 to
                 ' 15).
-                If m_Joken.Tyohyo = MDL_LZ31_001.TyohyoSyu.TanaMae Then
+                If m_Joken.Tyohyo = MDL_LZ31_001.TyohyoSyu.TanaMaeList Then
                     .Columns(13).Visible = False
                     .Columns(14).Visible = False
                     .Columns(11).Visible = False
@@ -683,7 +683,7 @@ Public Class FRM_LZ31_001
                         Exit Try
                     End If
 
-                    If m_Joken.Tyohyo = MDL_LZ31_001.TyohyoSyu.TanaMae Then
+                    If m_Joken.Tyohyo = MDL_LZ31_001.TyohyoSyu.TanaMaeList Then
                         newSheet.SheetName = SpdComm.CheckSameSheetNm(spdMain, "棚卸前リスト", False, 0)
                     Else
                         newSheet.SheetName = SpdComm.CheckSameSheetNm(spdMain, "棚卸リスト", False, 0)
@@ -918,7 +918,7 @@ Public Class FRM_LZ31_001
 
             If m_Joken.LotFl = genmLotFl.LOT Then
                 Select Case m_Joken.Tyohyo
-                    Case MDL_LZ31_001.TyohyoSyu.TanaMae
+                    Case MDL_LZ31_001.TyohyoSyu.TanaMaeList
                         FK01.FK01_WriteOpeLog("印刷", "棚卸前リスト, 倉庫コード: " & m_Joken.SoukoCd & ", 棚卸日: " & m_Joken.TanaYmd & ", LOT区分: " & radLotFl_Lot.Text)
                     Case MDL_LZ31_001.TyohyoSyu.TanaList
                         '2.0 印刷コモンを呼ぶ（印刷条件をセット）
@@ -927,7 +927,7 @@ Public Class FRM_LZ31_001
 
             Else
                 Select Case m_Joken.Tyohyo
-                    Case MDL_LZ31_001.TyohyoSyu.TanaMae
+                    Case MDL_LZ31_001.TyohyoSyu.TanaMaeList
                         FK01.FK01_WriteOpeLog("印刷", "棚卸前リスト, 倉庫コード: " & m_Joken.SoukoCd & ", 棚卸日: " & m_Joken.TanaYmd & ", LOT区分: " & radLotFl_Nomal.Text)
                     Case MDL_LZ31_001.TyohyoSyu.TanaList
                         '2.0 印刷コモンを呼ぶ（印刷条件をセット）
@@ -993,7 +993,7 @@ Public Class FRM_LZ31_001
 
             If m_Joken.LotFl = genmLotFl.LOT Then
                 Select Case m_Joken.Tyohyo
-                    Case MDL_LZ31_001.TyohyoSyu.TanaMae
+                    Case MDL_LZ31_001.TyohyoSyu.TanaMaeList
                         FK01.FK01_WriteOpeLog("エクセル", "棚卸前リスト, 倉庫コード: " & m_Joken.SoukoCd & ", 棚卸日: " & m_Joken.TanaYmd & ", LOT区分: " & radLotFl_Lot.Text)
                     Case MDL_LZ31_001.TyohyoSyu.TanaList
                         FK01.FK01_WriteOpeLog("エクセル", "棚卸リスト, 倉庫コード: " & m_Joken.SoukoCd & ", 棚卸日: " & m_Joken.TanaYmd & ", LOT区分: " & radLotFl_Lot.Text)
@@ -1001,7 +1001,7 @@ Public Class FRM_LZ31_001
 
             Else
                 Select Case m_Joken.Tyohyo
-                    Case MDL_LZ31_001.TyohyoSyu.TanaMae
+                    Case MDL_LZ31_001.TyohyoSyu.TanaMaeList
                         FK01.FK01_WriteOpeLog("エクセル", "棚卸前リスト, 倉庫コード: " & m_Joken.SoukoCd & ", 棚卸日: " & m_Joken.TanaYmd & ", LOT区分: " & radLotFl_Nomal.Text)
                     Case MDL_LZ31_001.TyohyoSyu.TanaList
                         FK01.FK01_WriteOpeLog("エクセル", "棚卸リスト, 倉庫コード: " & m_Joken.SoukoCd & ", 棚卸日: " & m_Joken.TanaYmd & ", LOT区分: " & radLotFl_Nomal.Text)
@@ -1113,7 +1113,7 @@ Public Class FRM_LZ31_001
             m_Design_Rows = 1
             '■寸法３の使用有無
             If gunyUSE_SUNPOU_3 = 0 Then
-                If m_Joken.Tyohyo = MDL_LZ31_001.TyohyoSyu.TanaMae Then
+                If m_Joken.Tyohyo = MDL_LZ31_001.TyohyoSyu.TanaMaeList Then
                     If m_Joken.LotFl = genmLotFl.Normal Then
                         '棚卸前_通常
                         m_Design_Cols = C_DSN_COLS_MAE_NOMAL
@@ -1138,7 +1138,7 @@ Public Class FRM_LZ31_001
                     m_Design_PageRow = C_DSN_PAGEROW
                 End If
             Else
-                If m_Joken.Tyohyo = MDL_LZ31_001.TyohyoSyu.TanaMae Then
+                If m_Joken.Tyohyo = MDL_LZ31_001.TyohyoSyu.TanaMaeList Then
                     If m_Joken.LotFl = genmLotFl.Normal Then
                         '棚卸前_通常
                         m_Design_Cols = C_DSN_COLS_MAE_NOMAL_SUNPOU_3

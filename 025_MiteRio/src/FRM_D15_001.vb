@@ -425,7 +425,7 @@ Public Partial Class FRM_D15_001
 
             'エラーチェック
             intRet = ErrCheck_Joken(objFocus, strErrMsg)
-            If Not intRet = FK00.C_Ret_Normal Then
+            If Not intRet = Com01Def.C_OK Then
                 Exit Try
             End If
 
@@ -455,7 +455,7 @@ Public Partial Class FRM_D15_001
                             "再度実行ボタンを押して下さい。"
                     Exit Try
 
-                Case FK00.C_Ret_Normal
+                Case Com01Def.C_OK
 
 
                 ' Any other non-normal code exits without a completion message. Whatever strErrMsg
@@ -552,7 +552,7 @@ Public Partial Class FRM_D15_001
                 End If
             End If
 
-            ErrCheck_Joken = FK00.C_Ret_Normal
+            ErrCheck_Joken = Com01Def.C_OK
 
         Catch ex As Exception
             PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & _

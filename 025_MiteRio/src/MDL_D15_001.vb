@@ -43,6 +43,15 @@ Module MDL_D15_001
     End Enum
 
     ''' <summary>
+    ''' 戻り値（Normal は画面側の Com01Def.C_OK と同じ 0）
+    ''' </summary>
+    Private Enum enmRtnCode
+        Normal = 0          '正常
+        SeigyoErr = -255    '制御エラー
+        TyusiErr = -1       '中止
+    End Enum
+
+    ''' <summary>
     ''' One sales slip header plus, in Bd, only those of its lines whose recalculated cost differs.
     ''' </summary>
     Private Structure typUriHd
@@ -415,10 +424,10 @@ Module MDL_D15_001
                 '原価算出
                 If UriBdStruct.G_TANKA_KBN = "K" Then
                     'JURの場合
-                    UriBdStruct.GENKA = Com07.COM07_RoundDecimal(UriBdStruct.JUR * UriBdStruct.GENTANKA)
+                    UriBdStruct.GENKA = Com07.COM07_RoundDecimal(UriBdStruct.JUR * UriBdStruct.GENTANKA, 0, Com07.Com07_RoundKbn.UpDown, False)
                 Else
                     'SURの場合
-                    UriBdStruct.GENKA = Com07.COM07_RoundDecimal(UriBdStruct.INSU * UriBdStruct.GENTANKA)
+                    UriBdStruct.GENKA = Com07.COM07_RoundDecimal(UriBdStruct.INSU * UriBdStruct.GENTANKA, 0, Com07.Com07_RoundKbn.UpDown, False)
                 End If
 
                 ' A unit cost of 0 comes back when the cumulative quantity is zero. Such lines are
@@ -870,7 +879,7 @@ Exit_Function:
             PO_ErrMsg = ""
 
             '指定伝票までの累計を取得
-            If GetRuikeiSum(P_UriBd.SOUKO_CD, P_UriBd.HIN_CD, 0, 0, 0, 0, gunyZAIKO_KAISI_YMD, PI_UriHd.DEN_YMD, RuikeiSum, PO_ErrMsg, FK11.uni_SRC_TABLE_5, PI_UriHd.DATA_NO, False) < 0 Then
+            If GetRuikeiSum(P_UriBd.SOUKO_CD, P_UriBd.HIN_CD, 0, 0, 0, 0, gunyZAIKO_KAISI_YMD, PI_UriHd.DEN_YMD, RuikeiSum, PO_ErrMsg, "5", PI_UriHd.DATA_NO, False) < 0 Then
                 GoTo Exit_Function
             End If
 
@@ -903,7 +912,7 @@ Exit_Function:
             End If
             ' The unit cost is rounded to gKetaTANKA_SYOSU_CALC places before being stored. The
             ' change check then compares this rounded value with the stored one.
-            wWork = Com07.COM07_RoundDecimal(wWork, gKetaTANKA_SYOSU_CALC)
+            wWork = Com07.COM07_RoundDecimal(wWork, gKetaTANKA_SYOSU_CALC, Com07.Com07_RoundKbn.UpDown, False)
 
             '原単価に値をセット
             P_UriBd.GENTANKA = wWork
@@ -946,7 +955,7 @@ Exit_Function:
             Next
 
             '更新日を排他制御に使うため確認せず
-            wRet = g_clsUri.UpdateOneDenpyo(UriHdStruct, wNowTime, False, PO_ErrMsg, False, False, True)
+            wRet = g_clsUri.UpdateOneDenpyo(UriHdStruct, wNowTime, False, PO_ErrMsg, False, False)
             Select Case wRet
                 Case -150, -100
                     RtnCode = wRet

@@ -991,6 +991,7 @@ Module SalesSummaryQuery
                 If .KikanTo2 <> "        " Then
                     buf = buf & " AND H.DEN_YMD <= '" & QuoteSql(.KikanTo2) & "' " & vbCrLf
                 End If
+                buf = buf & " AND B.DENKU_CD <> '590' " & vbCrLf
                 If .JigyouCd <> "" Then
                     buf = buf & " AND H.JIGYOU_CD = '" & QuoteSql(.JigyouCd) & "' " & vbCrLf
                 End If
@@ -1011,6 +1012,7 @@ Module SalesSummaryQuery
                 If .KikanTo2 <> "        " Then
                     buf = buf & " AND H.DEN_YMD <= '" & QuoteSql(.KikanTo2) & "' " & vbCrLf
                 End If
+                buf = buf & " AND B.DENKU_CD <> '590' " & vbCrLf
                 If .JigyouCd <> "" Then
                     buf = buf & " AND H.JIGYOU_CD = '" & QuoteSql(.JigyouCd) & "' " & vbCrLf
                 End If
@@ -1032,6 +1034,7 @@ Module SalesSummaryQuery
                 If .KikanTo2 <> "        " Then
                     buf = buf & " AND H.DEN_YMD <= '" & QuoteSql(.KikanTo2) & "' " & vbCrLf
                 End If
+                buf = buf & " AND B.DENKU_CD <> '590' " & vbCrLf
                 If .JigyouCd <> "" Then
                     buf = buf & " AND H.JIGYOU_CD = '" & QuoteSql(.JigyouCd) & "' " & vbCrLf
                 End If
@@ -1070,6 +1073,7 @@ Module SalesSummaryQuery
                 If .KikanTo2 <> "        " Then
                     buf = buf & " AND H.DEN_YMD <= '" & QuoteSql(.KikanTo2) & "' " & vbCrLf
                 End If
+                buf = buf & " AND B.DENKU_CD <> '590' " & vbCrLf
                 If .JigyouCd <> "" Then
                     buf = buf & " AND H.JIGYOU_CD = '" & QuoteSql(.JigyouCd) & "' " & vbCrLf
                 End If
@@ -1090,6 +1094,7 @@ Module SalesSummaryQuery
                 If .KikanTo2 <> "        " Then
                     buf = buf & " AND H.DEN_YMD <= '" & QuoteSql(.KikanTo2) & "' " & vbCrLf
                 End If
+                buf = buf & " AND B.DENKU_CD <> '590' " & vbCrLf
                 If .JigyouCd <> "" Then
                     buf = buf & " AND H.JIGYOU_CD = '" & QuoteSql(.JigyouCd) & "' " & vbCrLf
                 End If
@@ -1100,7 +1105,7 @@ Module SalesSummaryQuery
             ElseIf .ReportFormat = TyohyoKind.HinBnrHin Then
 
                 buf = buf & " D11_URI_HD AS H "
-                buf = buf & "LEFT JOIN D12_URI_BD AS BB ON BB.DATA_NO = H.DATA_NO AND BB.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN D12_URI_BD AS BB ON BB.DATA_NO = H.DATA_NO AND BB.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' AND BB.DENKU_CD <> '590' " & vbCrLf
                 buf = buf & "LEFT JOIN M32_TOKSK AS TK ON TK.TOKSK_CD = H.TOKSK_CD AND TK.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
                 buf = buf & "LEFT JOIN M52_HIN AS HN ON HN.HIN_CD = BB.HIN_CD AND HN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
                 buf = buf & "LEFT JOIN M29_TANTO AS TN ON TN.TAN_CD = H.TAN_CD AND TN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
@@ -1124,7 +1129,7 @@ Module SalesSummaryQuery
             ElseIf .ReportFormat = TyohyoKind.TanSeq Then
 
                 buf = buf & " D11_URI_HD AS H "
-                buf = buf & "LEFT JOIN D12_URI_BD AS BB ON BB.DATA_NO = H.DATA_NO AND BB.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN D12_URI_BD AS BB ON BB.DATA_NO = H.DATA_NO AND BB.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' AND BB.DENKU_CD <> '590' " & vbCrLf
                 buf = buf & "LEFT JOIN M32_TOKSK AS TK ON TK.TOKSK_CD = H.TOKSK_CD AND TK.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
                 buf = buf & "LEFT JOIN M52_HIN AS HN ON HN.HIN_CD = BB.HIN_CD AND HN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
                 buf = buf & "LEFT JOIN C06_DENKU AS DN ON  DN.DENKU_CD = BB.DENKU_CD AND DN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
@@ -1135,7 +1140,7 @@ Module SalesSummaryQuery
             ElseIf .ReportFormat = TyohyoKind.TanToksk Then
 
                 buf = buf & " D11_URI_HD AS H "
-                buf = buf & "LEFT JOIN D12_URI_BD AS BB ON BB.DATA_NO = H.DATA_NO AND BB.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN D12_URI_BD AS BB ON BB.DATA_NO = H.DATA_NO AND BB.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' AND BB.DENKU_CD <> '590' " & vbCrLf
                 buf = buf & "LEFT JOIN M32_TOKSK AS TK ON TK.TOKSK_CD = H.TOKSK_CD AND TK.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
                 buf = buf & "LEFT JOIN M52_HIN AS HN ON HN.HIN_CD = BB.HIN_CD AND HN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
                 buf = buf & "LEFT JOIN C06_DENKU AS DN ON  DN.DENKU_CD = BB.DENKU_CD AND DN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
@@ -1145,7 +1150,7 @@ Module SalesSummaryQuery
             ElseIf .ReportFormat = TyohyoKind.TanHinBnr Then
                 '担当品分類
                 buf = buf & " D11_URI_HD AS H "
-                buf = buf & "LEFT JOIN D12_URI_BD AS BB ON BB.DATA_NO = H.DATA_NO AND BB.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN D12_URI_BD AS BB ON BB.DATA_NO = H.DATA_NO AND BB.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' AND BB.DENKU_CD <> '590' " & vbCrLf
                 buf = buf & "LEFT JOIN M32_TOKSK AS TK ON TK.TOKSK_CD = H.TOKSK_CD AND TK.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
                 buf = buf & "LEFT JOIN M52_HIN AS HN ON HN.HIN_CD = BB.HIN_CD AND HN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
                 buf = buf & "LEFT JOIN M29_TANTO AS TN ON TN.TAN_CD = H.TAN_CD AND TN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' "
@@ -1170,7 +1175,7 @@ Module SalesSummaryQuery
             ElseIf .ReportFormat = TyohyoKind.TanHin Then
 
                 buf = buf & " D11_URI_HD AS H "
-                buf = buf & "LEFT JOIN D12_URI_BD AS BB ON BB.DATA_NO = H.DATA_NO AND BB.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
+                buf = buf & "LEFT JOIN D12_URI_BD AS BB ON BB.DATA_NO = H.DATA_NO AND BB.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' AND BB.DENKU_CD <> '590' " & vbCrLf
                 buf = buf & "LEFT JOIN M32_TOKSK AS TK ON TK.TOKSK_CD = H.TOKSK_CD AND TK.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
                 buf = buf & "LEFT JOIN M52_HIN AS HN ON HN.HIN_CD = BB.HIN_CD AND HN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
                 buf = buf & "LEFT JOIN C06_DENKU AS DN ON  DN.DENKU_CD = BB.DENKU_CD AND DN.KAISYA_CD = '" & QuoteSql(gstrKaiCd) & "' " & vbCrLf
@@ -1190,6 +1195,7 @@ Module SalesSummaryQuery
                 If .KikanTo2 <> "        " Then
                     buf = buf & " AND H.DEN_YMD <= '" & QuoteSql(.KikanTo2) & "' " & vbCrLf
                 End If
+                buf = buf & " AND B.DENKU_CD <> '590' " & vbCrLf
                 If .JigyouCd <> "" Then
                     buf = buf & " AND H.JIGYOU_CD = '" & QuoteSql(.JigyouCd) & "' " & vbCrLf
                 End If

@@ -8,6 +8,7 @@ Public Class DL21Tests
 
     Private ReadOnly m_initJigyou As FKDef.genmKnskInitJigyou = FK01.gunyKNSK_INIT_JIGYOU
     Private ReadOnly m_inpJigyou As String = FK01.gstrInpJigyou
+    Private ReadOnly m_oldAddParam As String() = FK01.gstrAddParam
 
     Public Sub New()
         ProgramRunner.InitFK01()
@@ -40,6 +41,7 @@ Public Class DL21Tests
     Public Sub Dispose() Implements IDisposable.Dispose
         FK01.gunyKNSK_INIT_JIGYOU = m_initJigyou
         FK01.gstrInpJigyou = m_inpJigyou
+        FK01.gstrAddParam = m_oldAddParam
         Cleanup()
     End Sub
 

@@ -30,6 +30,9 @@ Public Class ProgramStartTests
     <InlineData("DR41")>
     <InlineData("DR31")>
     <InlineData("M56")>
+    <InlineData("MR32")>
+    <InlineData("F72")>
+    <InlineData("M57")>
     Public Sub Program_starts_from_the_menu_and_shows_its_main_form(ByVal PI_PgId As String)
         Using runner As New ProgramRunner(PI_PgId)
             Dim handle As IntPtr = runner.Start()
