@@ -167,20 +167,20 @@ Partial Public Class FRM_LZ12_001
     ''' </summary>
     Private Const C_URIINP_PGID As String = "D11"           '画面ID（英数字３文字 \\\\\\\\\\要注意///////////）
     ''' <summary>
-    ''' Each exe name embeds its screen ID, as "D11" sits in "SeldaFen_D11.exe", so changing one
+    ''' Each exe name embeds its screen ID, as "D11" sits in "FkHb_D11.exe", so changing one
     ''' constant of a pair means changing the other to match.
     ''' </summary>
-    Private Const C_URIINP_EXENAME As String = "SeldaFen_D11.exe"           'exe名（上の画面と一緒のはず）
+    Private Const C_URIINP_EXENAME As String = "FkHb_D11.exe"           'exe名（上の画面と一緒のはず）
     Private Const C_SIRINP_PGID As String = "D31"           '画面ID（英数字３文字 \\\\\\\\\\要注意///////////）
-    Private Const C_SIRINP_EXENAME As String = "SeldaFen_D31.exe"           'exe名（上の画面と一緒のはず）
+    Private Const C_SIRINP_EXENAME As String = "FkHb_D31.exe"           'exe名（上の画面と一緒のはず）
     Private Const C_NSKINP_PGID As String = "D41"           '画面ID（英数字３文字 \\\\\\\\\\要注意///////////）
-    Private Const C_NSKINP_EXENAME As String = "SeldaFen_D41.exe"           'exe名（上の画面と一緒のはず）
+    Private Const C_NSKINP_EXENAME As String = "FkHb_D41.exe"           'exe名（上の画面と一緒のはず）
     Private Const C_CUTINP_PGID As String = "D63"           '画面ID（英数字３文字 \\\\\\\\\\要注意///////////）
-    Private Const C_CUTINP_EXENAME As String = "SeldaFen_D63.exe"           'exe名（上の画面と一緒のはず）
+    Private Const C_CUTINP_EXENAME As String = "FkHb_D63.exe"           'exe名（上の画面と一緒のはず）
     Private Const C_PRDINP_PGID As String = "D61"           '画面ID（英数字３文字 \\\\\\\\\\要注意///////////）
-    Private Const C_PRDINP_EXENAME As String = "SeldaFen_D61.exe"           'exe名（上の画面と一緒のはず）
+    Private Const C_PRDINP_EXENAME As String = "FkHb_D61.exe"           'exe名（上の画面と一緒のはず）
     Private Const C_MACINP_PGID As String = "D65"           '画面ID（英数字３文字 \\\\\\\\\\要注意///////////）
-    Private Const C_MACINP_EXENAME As String = "SeldaFen_D65.exe"           'exe名（上の画面と一緒のはず）
+    Private Const C_MACINP_EXENAME As String = "FkHb_D65.exe"           'exe名（上の画面と一緒のはず）
 
 
     'Excel設計シートの情報（シート名、開始行、行数、列数）
@@ -202,7 +202,7 @@ Partial Public Class FRM_LZ12_001
     ''' The name begins with a backslash, so it is a file name to join onto a folder path rather
     ''' than a complete path.
     ''' </summary>
-    Public Const C_XLS_CONVERT_FILENM As String = "\SeldaFen_HenkanMacro.xlsm"                   '大福帳でフォルダ作って変換する場合用
+    Public Const C_XLS_CONVERT_FILENM As String = "\FkHb_HenkanMacro.xlsm"                   '大福帳でフォルダ作って変換する場合用
     ''' <summary>
     ''' This macro name must exist inside the workbook named by C_XLS_CONVERT_FILENM.
     ''' </summary>

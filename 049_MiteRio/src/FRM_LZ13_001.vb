@@ -38,12 +38,6 @@ Partial Public Class FRM_LZ13_001
     Private Const C_STYLENAME_SUNPOU As String = "stySunpou"
 
     ''' <summary>
-    ''' The name begins with a backslash, so the directory it is joined to must not end with one, or
-    ''' the path gets a doubled separator.
-    ''' </summary>
-    Private Const C_XLS_FMT_FILENM As String = "\SeldaFen_ListFmtLZ13_在庫照会.xlsx"
-
-    ''' <summary>
     ''' With C_DSN_ROWS = 1, each record takes one ruled row, so C_DSN_PAGEROW and C_DSN_PAGEROW_LOT
     ''' are also the record counts per page: 58 normally and 44 in the lot layout. These values must
     ''' match the ruled layout of the template workbook.
@@ -58,22 +52,16 @@ Partial Public Class FRM_LZ13_001
     ''' both together so they keep naming the same entry program.
     ''' </summary>
     Private Const C_URIINP_PGID As String = "D11"           '売上入力画面のID
-    Private Const C_URIINP_EXENAME As String = "SeldaFen_D11.exe"
 
     Private Const C_SIRINP_PGID As String = "D31"           '仕入入力画面のID
-    Private Const C_SIRINP_EXENAME As String = "SeldaFen_D31.exe"
 
     Private Const C_NSKINP_PGID As String = "D41"           '入出庫入力画面のID
-    Private Const C_NSKINP_EXENAME As String = "SeldaFen_D41.exe"
 
     Private Const C_CUTINP_PGID As String = "D63"           '在庫調整入力画面のID
-    Private Const C_CUTINP_EXENAME As String = "SeldaFen_D63.exe"
 
     Private Const C_PRDINP_PGID As String = "D61"           '生産入力画面のID
-    Private Const C_PRDINP_EXENAME As String = "SeldaFen_D61.exe"
 
     Private Const C_MACINP_PGID As String = "D65"           'マニュフェスト入力画面のID
-    Private Const C_MACINP_EXENAME As String = "SeldaFen_D65.exe"
 
 
     Private m_mode As MyMode    'フォームの状態

@@ -144,7 +144,7 @@ Partial Public Class FRM_LZ11_001
             cboTyohyo_SelectedIndexChanged(Nothing, Nothing)
 
             'ロット管理なしの場合はロット関連項目を隠す
-            If FK01.gunyLOT_YOUHI = FKDef.genmLotYouhi.NoNeed Then
+            If FK01.gunyLOT_YOUHI = FKDef.genmLotYouhi.NotNeed Then
                 lblTitleLotFl.Visible = False
                 chkLotFl_Fukumu.Visible = False
                 ' This overrides the restored value so hidden lot conditions never take effect.

@@ -2,7 +2,7 @@ Imports System.Text
 
 Partial Public Class FRM_LZ11_001
 
-    Inherits FK_COMMON.FRM_COM01_001
+    Inherits FRM_COM01_001
 
 #Region "定数定義 (ローカル)"
 
@@ -61,7 +61,7 @@ Partial Public Class FRM_LZ11_001
             If ret < 0 Then
                 PO_ErrMsg = "起動PGテーブルの読み込みに失敗しました。"
                 Exit Try
-            ElseIf ret = FK_COMMON.Com01Def.Com01Err.Inv Then
+            ElseIf ret = Com01Def.Com01Err.Inv Then
                 ErrStatus = 15
                 Exit Try
             End If

@@ -136,7 +136,7 @@ Partial Public Class FRM_LU31_001
 
             '消費税率変更対応
             '納入現金
-            If Not gunyUSE_NYUKN_KESI = cKbn連動_連動 Then
+            If Not gunyUSE_NYUKN_KESI = FKDef.genmKyokaKbn.Ari Then
                 ' The column at index 10 is shown only when gunyUSE_NYUKN_KESI equals cKbn連動_連動.
                 Me.spdMain.Sheets(0).Columns(10).Visible = False
             End If
@@ -644,7 +644,7 @@ Partial Public Class FRM_LU31_001
                         ' active for the AddRow calls that follow.
                         spdMain.ActiveSheet.RowCount = 0
 
-                        If m_Joken.Bikou_Up = BikoUp.Nohin_Su Then
+                        If m_Joken.Bikou_Up = MDL_LU31_001.Bikou_Up_Hyo.Nounyusaki Then
                             ' The header of the column at index 13 depends on the Bikou_Up
                             ' setting.
                             spdMain.ActiveSheet.ColumnHeader.Cells(0, 13).Text = "納入先名1"

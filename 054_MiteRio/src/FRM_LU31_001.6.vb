@@ -174,7 +174,7 @@ Partial Public Class FRM_LU31_001
                     ' customer-total rows still print.
                     If drNext Is Nothing Then
                         'リストに該当データ無いとき(初期残のみの場合)
-                        m_denKei.Initialize(True, Nothing)
+                        m_denKei.Initialize(True, Nothing, 0)
                     Else
 
                         ' The first slip of a section starts from the opening balance.

@@ -42,13 +42,13 @@ Partial Module CellDefinitions
             Dim lstWhere As New List(Of String)
 
             If PI_Joken.PrdState_Mi = True Then
-                lstWhere.Add("H.PRD_STATE = " & HD_PRD_STATE.enmPrdState_Mi)
+                lstWhere.Add("H.PRD_STATE = " & FKDef.genmPrdState.Mi)
             End If
             If PI_Joken.PrdState_Start = True Then
-                lstWhere.Add("H.PRD_STATE = " & HD_PRD_STATE.enmPrdState_Start)
+                lstWhere.Add("H.PRD_STATE = " & FKDef.genmPrdState.Start)
             End If
             If PI_Joken.PrdState_Finish = True Then
-                lstWhere.Add("H.PRD_STATE = " & HD_PRD_STATE.enmPrdState_Finish)
+                lstWhere.Add("H.PRD_STATE = " & FKDef.genmPrdState.Finish)
             End If
 
             If lstWhere.Count = 1 Then
@@ -78,21 +78,21 @@ Partial Module CellDefinitions
         End If
 
         If Trim(PI_Joken.JyuNoFr) <> "" Then
-            sbRet.AppendLine("H.JYU_NO >= '" & DateFormatHelper.Com06_ForSql(PI_Joken.JyuNoFr, False) & "' AND ")
+            sbRet.AppendLine("H.JYU_NO >= '" & Com06.Com06_ForSql(PI_Joken.JyuNoFr, False) & "' AND ")
         End If
         If Trim(PI_Joken.JyuNoTo) <> "" Then
-            sbRet.AppendLine("H.JYU_NO <= '" & DateFormatHelper.Com06_ForSql(PI_Joken.JyuNoTo, False) & "' AND ")
+            sbRet.AppendLine("H.JYU_NO <= '" & Com06.Com06_ForSql(PI_Joken.JyuNoTo, False) & "' AND ")
         End If
 
         If PI_Joken.KanseihinCd <> "" Then
             sbRet.AppendLine("H.KANSEIHIN_CD = '" & PI_Joken.KanseihinCd & "' AND ")
         End If
         If PI_Joken.KanseihinNm_Like <> "" Then
-            sbRet.AppendLine("(LOWER(KanHN.HIN_NM) LIKE LOWER(N'%" & DateFormatHelper.Com06_ForSql(PI_Joken.KanseihinNm_Like, False) & "%')) AND ")
+            sbRet.AppendLine("(LOWER(KanHN.HIN_NM) LIKE LOWER(N'%" & Com06.Com06_ForSql(PI_Joken.KanseihinNm_Like, False) & "%')) AND ")
         End If
         ' 2014.07.16 INS START
         If PI_Joken.Hd_LotNo_Like <> "" Then
-            sbRet.AppendLine("(LOWER(H.LOT_NO) LIKE LOWER('%" & DateFormatHelper.Com06_ForSql(PI_Joken.Hd_LotNo_Like, False) & "%')) AND ")
+            sbRet.AppendLine("(LOWER(H.LOT_NO) LIKE LOWER('%" & Com06.Com06_ForSql(PI_Joken.Hd_LotNo_Like, False) & "%')) AND ")
         End If
         ' 2014.07.16 INS End
 
@@ -135,7 +135,7 @@ Partial Module CellDefinitions
 
         'メモ
         If PI_Joken.Memo_Like <> "" Then
-            sbRet.AppendLine("(LOWER(H.MEMO) LIKE LOWER(N'%" & DateFormatHelper.Com06_ForSql(PI_Joken.Memo_Like, False) & "%')) AND ")
+            sbRet.AppendLine("(LOWER(H.MEMO) LIKE LOWER(N'%" & Com06.Com06_ForSql(PI_Joken.Memo_Like, False) & "%')) AND ")
         End If
 
         If PI_Joken.Hd_InsuFr <> "" Then
@@ -174,10 +174,10 @@ Partial Module CellDefinitions
             sbRet.AppendLine("H.INPMAN = '" & PI_Joken.InpmanCd & "' AND ")
         End If
         If PI_Joken.ChgYmdFr <> "" Then
-            sbRet.AppendLine("H.CHG_YMD >= '" & DateFormatHelper.Com06_DayFmt(PI_Joken.ChgYmdFr) & " 00:00:00' AND ")
+            sbRet.AppendLine("H.CHG_YMD >= '" & Com06.Com06_DayFmt(PI_Joken.ChgYmdFr) & " 00:00:00' AND ")
         End If
         If PI_Joken.ChgYmdTo <> "" Then
-            sbRet.AppendLine("H.CHG_YMD <= '" & DateFormatHelper.Com06_DayFmt(PI_Joken.ChgYmdTo) & " 23:59:59' AND ")
+            sbRet.AppendLine("H.CHG_YMD <= '" & Com06.Com06_DayFmt(PI_Joken.ChgYmdTo) & " 23:59:59' AND ")
         End If
 
         ' 材料抽出の場合
@@ -188,15 +188,15 @@ Partial Module CellDefinitions
             End If
 
             If PI_Joken.Hinmei_Like <> "" Then
-                sbRet.AppendLine("(LOWER(B.HIN_NM1) LIKE LOWER(N'%" & DateFormatHelper.Com06_ForSql(PI_Joken.Hinmei_Like, False) & "%')) AND ")
+                sbRet.AppendLine("(LOWER(B.HIN_NM1) LIKE LOWER(N'%" & Com06.Com06_ForSql(PI_Joken.Hinmei_Like, False) & "%')) AND ")
             End If
 
             If PI_Joken.HinNm2_Like <> "" Then
-                sbRet.AppendLine("(LOWER(B.KIKAKU) LIKE LOWER(N'%" & DateFormatHelper.Com06_ForSql(PI_Joken.HinNm2_Like, False) & "%')) AND ")
+                sbRet.AppendLine("(LOWER(B.KIKAKU) LIKE LOWER(N'%" & Com06.Com06_ForSql(PI_Joken.HinNm2_Like, False) & "%')) AND ")
             End If
 
             If PI_Joken.LotNo_Like <> "" Then
-                sbRet.AppendLine("(LOWER(B.LOT_NO) LIKE LOWER('%" & DateFormatHelper.Com06_ForSql(PI_Joken.LotNo_Like, False) & "%')) AND ")
+                sbRet.AppendLine("(LOWER(B.LOT_NO) LIKE LOWER('%" & Com06.Com06_ForSql(PI_Joken.LotNo_Like, False) & "%')) AND ")
             End If
 
             '倉庫コード
@@ -341,7 +341,7 @@ Partial Module CellDefinitions
 
             '備考
             If PI_Joken.Bikou_Like <> "" Then
-                sbRet.AppendLine("LOWER(B.BIKOU) LIKE LOWER(N'%" & DateFormatHelper.Com06_ForSql(PI_Joken.Bikou_Like, False) & "%') AND ")
+                sbRet.AppendLine("LOWER(B.BIKOU) LIKE LOWER(N'%" & Com06.Com06_ForSql(PI_Joken.Bikou_Like, False) & "%') AND ")
             End If
 
             'チェックマーク

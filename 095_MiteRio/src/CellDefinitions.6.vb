@@ -47,8 +47,8 @@ Partial Module CellDefinitions
 
                     ' JigyouCd is set only when the initial-office setting is LoginJigyou;
                     ' otherwise it keeps the Initialize default.
-                    If ReportSettings.gunyKNSK_INIT_JIGYOU = Definitions.genmKnskInitJigyou.LoginJigyou Then
-                        PO_Joken.JigyouCd = ReportSettings.gstrInpJigyou
+                    If FK01.gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
+                        PO_Joken.JigyouCd = FK01.gstrInpJigyou
                     End If
 
                     '１行目
@@ -137,8 +137,8 @@ Partial Module CellDefinitions
 
                     PO_Joken.LineCount = 2                    '行数
 
-                    If ReportSettings.gunyKNSK_INIT_JIGYOU = Definitions.genmKnskInitJigyou.LoginJigyou Then
-                        PO_Joken.JigyouCd = ReportSettings.gstrInpJigyou
+                    If FK01.gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
+                        PO_Joken.JigyouCd = FK01.gstrInpJigyou
                     End If
 
                     '１行目
@@ -197,8 +197,8 @@ Partial Module CellDefinitions
 
                     PO_Joken.LineCount = 3                    '行数
 
-                    If ReportSettings.gunyKNSK_INIT_JIGYOU = Definitions.genmKnskInitJigyou.LoginJigyou Then
-                        PO_Joken.JigyouCd = ReportSettings.gstrInpJigyou
+                    If FK01.gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
+                        PO_Joken.JigyouCd = FK01.gstrInpJigyou
                     End If
 
                     '１行目
@@ -271,8 +271,8 @@ Partial Module CellDefinitions
 
                     PO_Joken.LineCount = 1                    '行数
 
-                    If ReportSettings.gunyKNSK_INIT_JIGYOU = Definitions.genmKnskInitJigyou.LoginJigyou Then
-                        PO_Joken.JigyouCd = ReportSettings.gstrInpJigyou
+                    If FK01.gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
+                        PO_Joken.JigyouCd = FK01.gstrInpJigyou
                     End If
 
                     ' With one line per record, every item goes to 1, and the order of these 13
@@ -310,8 +310,8 @@ Partial Module CellDefinitions
                     PO_Joken.PrdState_Start = False     '           開始
                     PO_Joken.PrdState_Finish = True     '           完成
 
-                    If ReportSettings.gunyKNSK_INIT_JIGYOU = Definitions.genmKnskInitJigyou.LoginJigyou Then
-                        PO_Joken.JigyouCd = ReportSettings.gstrInpJigyou
+                    If FK01.gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
+                        PO_Joken.JigyouCd = FK01.gstrInpJigyou
                     End If
 
                     ' SyukeiGokei together with GokeiType picks which total is built on the shared
@@ -334,8 +334,8 @@ Partial Module CellDefinitions
                     PO_Joken.PrdState_Start = False     '           開始
                     PO_Joken.PrdState_Finish = True     '           完成
 
-                    If ReportSettings.gunyKNSK_INIT_JIGYOU = Definitions.genmKnskInitJigyou.LoginJigyou Then
-                        PO_Joken.JigyouCd = ReportSettings.gstrInpJigyou
+                    If FK01.gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
+                        PO_Joken.JigyouCd = FK01.gstrInpJigyou
                     End If
 
                     PO_Joken.SyukeiGokei = True   '集計区分
@@ -358,8 +358,8 @@ Partial Module CellDefinitions
                     PO_Joken.PrdState_Start = True      '          開始
                     PO_Joken.PrdState_Finish = True     '          完成
 
-                    If ReportSettings.gunyKNSK_INIT_JIGYOU = Definitions.genmKnskInitJigyou.LoginJigyou Then
-                        PO_Joken.JigyouCd = ReportSettings.gstrInpJigyou
+                    If FK01.gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
+                        PO_Joken.JigyouCd = FK01.gstrInpJigyou
                     End If
 
                     PO_Joken.SyukeiGokei = True   '集計区分
@@ -380,8 +380,8 @@ Partial Module CellDefinitions
                     PO_Joken.PrdState_Start = True      '          開始
                     PO_Joken.PrdState_Finish = True     '          完成
 
-                    If ReportSettings.gunyKNSK_INIT_JIGYOU = Definitions.genmKnskInitJigyou.LoginJigyou Then
-                        PO_Joken.JigyouCd = ReportSettings.gstrInpJigyou
+                    If FK01.gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
+                        PO_Joken.JigyouCd = FK01.gstrInpJigyou
                     End If
 
                     PO_Joken.SyukeiGokei = True   '集計区分
@@ -451,14 +451,14 @@ Partial Module CellDefinitions
                     .AddList("担当者", "担当者")
                     .AddList("明細商品", "明細商品")
                     .AddList("完成品カナ名", "完成品カナ名")
-                    ' The labels come from the six classification names in ReportSettings. If one
+                    ' The labels come from the six classification names in FK01. If one
                     ' is empty, the entry reads just "完成品" and duplicates the first item.
-                    .AddList("完成品" + ReportSettings.gstrHIN_BNR1, "完成品" + ReportSettings.gstrHIN_BNR1)
-                    .AddList("完成品" + ReportSettings.gstrHIN_BNR2, "完成品" + ReportSettings.gstrHIN_BNR2)
-                    .AddList("完成品" + ReportSettings.gstrHIN_BNR3, "完成品" + ReportSettings.gstrHIN_BNR3)
-                    .AddList("完成品" + ReportSettings.gstrHIN_BNR4, "完成品" + ReportSettings.gstrHIN_BNR4)
-                    .AddList("完成品" + ReportSettings.gstrHIN_BNR5, "完成品" + ReportSettings.gstrHIN_BNR5)
-                    .AddList("完成品" + ReportSettings.gstrHIN_BNR6, "完成品" + ReportSettings.gstrHIN_BNR6)
+                    .AddList("完成品" + FK01.gstrHIN_BNR1, "完成品" + FK01.gstrHIN_BNR1)
+                    .AddList("完成品" + FK01.gstrHIN_BNR2, "完成品" + FK01.gstrHIN_BNR2)
+                    .AddList("完成品" + FK01.gstrHIN_BNR3, "完成品" + FK01.gstrHIN_BNR3)
+                    .AddList("完成品" + FK01.gstrHIN_BNR4, "完成品" + FK01.gstrHIN_BNR4)
+                    .AddList("完成品" + FK01.gstrHIN_BNR5, "完成品" + FK01.gstrHIN_BNR5)
+                    .AddList("完成品" + FK01.gstrHIN_BNR6, "完成品" + FK01.gstrHIN_BNR6)
                 End With
             Next
 

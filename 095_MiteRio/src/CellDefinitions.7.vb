@@ -18,15 +18,15 @@ Partial Module CellDefinitions
             PO_ErrMsg = ""
             ' Single quotes are doubled because the company code is joined into SQL string
             ' literals below.
-            Dim strKaiCd As String = Replace(AppGlobals.gstrKaiCd, "'", "''")
+            Dim strKaiCd As String = Replace(FK01.gstrKaiCd, "'", "''")
             ColList = ""
             ' Each SqlColNm goes into the select list as raw SQL text, in array order after
             ' DATA_NO and LINE_NO. It must name one of the table aliases defined in the FROM
             ' clause below. The list must not be empty, because the fixed columns end with a
             ' comma.
-            For i As Integer = 0 To UBound(ExportColumns.gusrFK12_ColSelect)
+            For i As Integer = 0 To UBound(FK12.gusrFK12_ColSelect)
                 If ColList <> "" Then ColList &= ", "
-                ColList &= ExportColumns.gusrFK12_ColSelect(i).SqlColNm
+                ColList &= FK12.gusrFK12_ColSelect(i).SqlColNm
             Next
 
             ' DISTINCT folds rows that come out identical. DATA_NO and LINE_NO are always
@@ -132,20 +132,20 @@ Partial Module CellDefinitions
             ' Up to three user sort keys, so both sort arrays need at least three entries. A blank
             ' entry is skipped.
             For i As Integer = 0 To 2
-                If ExportColumns.gintFK12_SortCol(i) <> "" Then
+                If FK12.gintFK12_SortCol(i) <> "" Then
                     ' The column and its direction go into the SQL as raw text. The trailing comma
                     ' is safe because the DATA_NO key always follows.
-                    strSql.AppendLine(ExportColumns.gintFK12_SortCol(i) & " " & _
-                                      ExportColumns.gstrFK12_SortType(i) & ", ")
+                    strSql.AppendLine(FK12.gintFK12_SortCol(i) & " " & _
+                                      FK12.gstrFK12_SortType(i) & ", ")
                 End If
             Next
             ' Example: sort keys {"H.DEN_YMD", "", ""} with type "DESC" give "ORDER BY H.DEN_YMD
             ' DESC, B.DATA_NO ASC , B.LINE_NO ASC".
             strSql.AppendLine(" B.DATA_NO ASC ")
             '行番号もつけるディフォルトで
-            If Trim(ExportColumns.gintFK12_SortCol(0)) <> "B.LINE_NO" And _
-                Trim(ExportColumns.gintFK12_SortCol(1)) <> "B.LINE_NO" And _
-                Trim(ExportColumns.gintFK12_SortCol(2)) <> "B.LINE_NO" Then
+            If Trim(FK12.gintFK12_SortCol(0)) <> "B.LINE_NO" And _
+                Trim(FK12.gintFK12_SortCol(1)) <> "B.LINE_NO" And _
+                Trim(FK12.gintFK12_SortCol(2)) <> "B.LINE_NO" Then
                 ' The line number is added as the last tie-breaker only when no user key already
                 ' sorts by it, so it is never listed twice.
                 strSql.AppendLine(" , B.LINE_NO ASC")
@@ -153,7 +153,7 @@ Partial Module CellDefinitions
 
             ' A negative result from the adapter means the read failed. PO_ds may then be empty or
             ' partly filled.
-            If AppGlobals.gcnnMain.ExecuteAdapter(strSql.ToString, PO_ds, "") < 0 Then
+            If FK01.gcnnMain.ExecuteAdapter(strSql.ToString, PO_ds, "") < 0 Then
                 PO_ErrMsg = "生産データの読み込みに失敗しました"
                 Exit Function
             End If
@@ -265,7 +265,7 @@ Partial Module CellDefinitions
         Dim KesiZan As Boolean      '表示消しセットしていない場合の伝票行表示、1:全て,2:残数のみ
         Dim KaiPage As Boolean      '改ページする
         Dim ZeiKomi As Boolean      '見積書発行時の税込SWが設定されている時、True
-        Dim ZeiSyutuHou As Definitions.genmZeiSansyutu   '税込時に税額の算出方法
+        Dim ZeiSyutuHou As FKDef.genmZeiSansyutu   '税込時に税額の算出方法
         Dim LineCount As Integer    '指定行数ごとに改行する 2行形式は2 3行形式は3以上 1行の場合は0
 
         '項目のセット
@@ -433,7 +433,7 @@ Partial Module CellDefinitions
             LineCount = 2
             KaiPage = False
             ZeiKomi = True
-            ZeiSyutuHou = Definitions.genmZeiSansyutu.Denpyo
+            ZeiSyutuHou = FKDef.genmZeiSansyutu.Denpyo
 
             Hyoji_1 = New List(Of CellDef)
             Hyoji_2 = New List(Of CellDef)

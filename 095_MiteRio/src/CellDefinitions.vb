@@ -176,7 +176,7 @@ Partial Module CellDefinitions
             ' The condition text is placed directly in front of this company filter, so it must be
             ' empty or end with a connector such as AND. Single quotes in the company code are
             ' doubled for the SQL literal.
-            StrSQL.AppendLine(" H.KAISYA_CD = '" & Replace(ReportSettings.gstrKaiCd, "'", "''") & "' ")
+            StrSQL.AppendLine(" H.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")
 
             '並び順の編集
             StrSQL.Append("ORDER BY ")
@@ -246,27 +246,27 @@ Partial Module CellDefinitions
                         ' These labels are built at run time from the configured class names;
                         ' Select Case takes the first match, so a label equal to one of the fixed
                         ' labels above goes to that earlier case.
-                        Case "完成品" & ReportSettings.gstrHIN_BNR1
+                        Case "完成品" & FK01.gstrHIN_BNR1
                             StrSQL.Append("KanHN.HIN_BNR_CD1 ASC ")
                             PI_Joken.ColNm_Key(i) = "HIN_BNR_CD1"
                             PI_Joken.ColNm_KeyRm(i) = "HIN_BNR_NM1"
-                        Case "完成品" & ReportSettings.gstrHIN_BNR2
+                        Case "完成品" & FK01.gstrHIN_BNR2
                             StrSQL.Append("KanHN.HIN_BNR_CD2 ASC ")
                             PI_Joken.ColNm_Key(i) = "HIN_BNR_CD2"
                             PI_Joken.ColNm_KeyRm(i) = "HIN_BNR_NM2"
-                        Case "完成品" & ReportSettings.gstrHIN_BNR3
+                        Case "完成品" & FK01.gstrHIN_BNR3
                             StrSQL.Append("KanHN.HIN_BNR_CD3 ASC ")
                             PI_Joken.ColNm_Key(i) = "HIN_BNR_CD3"
                             PI_Joken.ColNm_KeyRm(i) = "HIN_BNR_NM3"
-                        Case "完成品" & ReportSettings.gstrHIN_BNR4
+                        Case "完成品" & FK01.gstrHIN_BNR4
                             StrSQL.Append("KanHN.HIN_BNR_CD4 ASC ")
                             PI_Joken.ColNm_Key(i) = "HIN_BNR_CD4"
                             PI_Joken.ColNm_KeyRm(i) = "HIN_BNR_NM4"
-                        Case "完成品" & ReportSettings.gstrHIN_BNR5
+                        Case "完成品" & FK01.gstrHIN_BNR5
                             StrSQL.Append("KanHN.HIN_BNR_CD5 ASC ")
                             PI_Joken.ColNm_Key(i) = "HIN_BNR_CD5"
                             PI_Joken.ColNm_KeyRm(i) = "HIN_BNR_NM5"
-                        Case "完成品" & ReportSettings.gstrHIN_BNR6
+                        Case "完成品" & FK01.gstrHIN_BNR6
                             StrSQL.Append("KanHN.HIN_BNR_CD6 ASC ")
                             PI_Joken.ColNm_Key(i) = "HIN_BNR_CD6"
                             PI_Joken.ColNm_KeyRm(i) = "HIN_BNR_NM6"
@@ -284,7 +284,7 @@ Partial Module CellDefinitions
             ' record stay together in line order under equal sort keys.
             StrSQL.AppendLine(", H.DATA_NO ASC, B.LINE_NO ASC ")
 
-            If ReportSettings.gcnnMain.ExecuteAdapter(StrSQL.ToString(), PO_ds, "") < 0 Then
+            If FK01.gcnnMain.ExecuteAdapter(StrSQL.ToString(), PO_ds, "") < 0 Then
                 '失敗した場合
                 PO_ErrMsg = "生産データの読み込みに失敗しました"
                 GoTo L_END            '終了

@@ -38,7 +38,7 @@ Module MDL_LZ61_Main
     Public m_defaultJoken As New List(Of String)
     Public m_curJoken As CellDefinitions.Joken
     Public m_ExcelTemplateNm As String
-    Public m_frmSyori As ProgressDialog = Nothing
+    Public m_frmSyori As FRM_COM09_001 = Nothing
 
     Public m_Chart_Sort As ChertSort = ChertSort.Kin
     Public m_Chart_Rank As Integer = 10
@@ -77,11 +77,11 @@ Module MDL_LZ61_Main
             ' Both calls must come before any form or control is created.
             Application.SetCompatibleTextRenderingDefault(False)
 
-            AppGlobals.gstrPgID = C_PG_ID
+            FK01.gstrPgID = C_PG_ID
             ' Exit Sub inside the Try still runs Finally, so any message from initialisation is
             ' shown and the mutex is released.
-            If AppGlobals.FK01_Initialize(True, strMsg) <> 0 Then Exit Sub
-            AppGlobals.FK01_WriteOpeLog("起動", "")
+            If FK01.FK01_Initialize(True, strMsg) <> 0 Then Exit Sub
+            FK01.FK01_WriteOpeLog("起動", "")
 
 
             Using FRM_LZ61_001 As New ProductionDetailForm
@@ -93,7 +93,7 @@ Module MDL_LZ61_Main
             End Using
 
             '終了処理
-            AppGlobals.FK01_Finalize()
+            FK01.FK01_Finalize()
 
         Catch ex As Exception
             ' Frame 0 is Main itself, not the place where the exception was thrown.
@@ -158,7 +158,7 @@ Module MDL_LZ61_Main
             Me.BIKOU_2 = PI_Bikou2
             Me.BIKOU_3 = PI_Bikou3
         End Sub
-        Public Sub CopyItem(ByRef PI_Unyo As AppGlobals.gtypUnyoInfo)
+        Public Sub CopyItem(ByRef PI_Unyo As FK01.gtypUnyoInfo)
             Me.TAN_CD = PI_Unyo.TAN_CD
             Me.PGID = PI_Unyo.PGID
             Me.KEY_NM = PI_Unyo.KEY_NM

@@ -448,7 +448,7 @@ Partial Class OutputItemForm
         Me.txtBukaCd.orgNeedKeyDownSansyo = True
         Me.txtBukaCd.orgNeedValidCheck = True
         Me.txtBukaCd.orgNeedZaikoYou = False
-        Me.txtBukaCd.orgSiyoFlg = FK02.UsageFlag.SiyoAll
+        Me.txtBukaCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtBukaCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Buka
         Me.txtBukaCd.Size = New System.Drawing.Size(55, 19)
         Me.txtBukaCd.TabIndex = 15
@@ -623,7 +623,7 @@ Partial Class OutputItemForm
         Me.txtHd_SoukoCd.orgNeedKeyDownSansyo = True
         Me.txtHd_SoukoCd.orgNeedValidCheck = True
         Me.txtHd_SoukoCd.orgNeedZaikoYou = False
-        Me.txtHd_SoukoCd.orgSiyoFlg = FK02.UsageFlag.SiyoAll
+        Me.txtHd_SoukoCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHd_SoukoCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Souko
         Me.txtHd_SoukoCd.Size = New System.Drawing.Size(55, 19)
         Me.txtHd_SoukoCd.TabIndex = 17

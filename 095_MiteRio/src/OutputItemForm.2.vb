@@ -23,7 +23,7 @@ Partial Public Class OutputItemForm
             Dim prINI001() As String
 
             'ショートカットキー登録
-            ControlDefaults.SetShortcuts(Me, GcShortcut1, New String() _
+            CtlDef.SetShortcuts(Me, GcShortcut1, New String() _
                    {"cboJoken", "chkSouGokeiOn", "txtKeijouCd", "txtDataStartLine", "cboPrinter", "txtInpman", "txtSirskCd"}, True)
 
             '画面共通初期化
@@ -33,20 +33,20 @@ Partial Public Class OutputItemForm
             spdOutputItem.TabStripPolicy = FarPoint.Win.Spread.TabStripPolicy.Always
             SpdComm.SetFocusIndicator(spdOutputItem)
 
-            lblHinNm2Title.Text = ReportSettings.gstrKIKAKU_TITLE
+            lblHinNm2Title.Text = FK01.gstrKIKAKU_TITLE
 
             'コンボボックス設定
-            ComboBoxHelper.FK04_SetCombo_HinSyu(True, "5", strMSG, New Object() {ProductTypeComboBox})
+            FK04.FK04_SetCombo_HinSyu(True, "5", strMSG, New Object() {ProductTypeComboBox})
 
             '事業所(1)のコンボボックスセット
-            ComboBoxHelper.FK04_SetCombo_Jigyou(True, strMSG, New Object() {BusinessComboBox})
+            FK04.FK04_SetCombo_Jigyou(True, strMSG, New Object() {BusinessComboBox})
 
             '法則表示非表示
             strMSG = ""
 
             '文字最大長の設定
 
-            If ReportSettings.gunyUSE_SUNPOU_3 = 0 Then
+            If FK01.gunyUSE_SUNPOU_3 = 0 Then
                 ' With the third dimension switched off, its labels and the four txt*_Sunpou_3
                 ' boxes are hidden. Those boxes still receive their range settings below.
                 lblTitle_Sunpou_3_Hd.Visible = False
@@ -80,19 +80,19 @@ Partial Public Class OutputItemForm
             txtLotNo.MaxLength = 12         'ロットNo.(終了)
 
             '品目分類名の設定
-            lblHinKbnNm1.Text = ReportSettings.gstrHIN_KBN1
-            lblHinKbnNm2.Text = ReportSettings.gstrHIN_KBN2
-            lblHinKbnNm3.Text = ReportSettings.gstrHIN_KBN3
-            lblHinKbnNm4.Text = ReportSettings.gstrHIN_KBN4
-            lblHinKbnNm5.Text = ReportSettings.gstrHIN_KBN5
+            lblHinKbnNm1.Text = FK01.gstrHIN_KBN1
+            lblHinKbnNm2.Text = FK01.gstrHIN_KBN2
+            lblHinKbnNm3.Text = FK01.gstrHIN_KBN3
+            lblHinKbnNm4.Text = FK01.gstrHIN_KBN4
+            lblHinKbnNm5.Text = FK01.gstrHIN_KBN5
 
             '品目分類番号の設定
-            lblHinBnr1.Text = ReportSettings.gstrHIN_BNR1
-            lblHinBnr2.Text = ReportSettings.gstrHIN_BNR2
-            lblHinBnr3.Text = ReportSettings.gstrHIN_BNR3
-            lblHinBnr4.Text = ReportSettings.gstrHIN_BNR4
-            lblHinBnr5.Text = ReportSettings.gstrHIN_BNR5
-            lblHinBnr6.Text = ReportSettings.gstrHIN_BNR6
+            lblHinBnr1.Text = FK01.gstrHIN_BNR1
+            lblHinBnr2.Text = FK01.gstrHIN_BNR2
+            lblHinBnr3.Text = FK01.gstrHIN_BNR3
+            lblHinBnr4.Text = FK01.gstrHIN_BNR4
+            lblHinBnr5.Text = FK01.gstrHIN_BNR5
+            lblHinBnr6.Text = FK01.gstrHIN_BNR6
 
             'コンボボックスの初期設定
             Call CellDefinitions.SetSortCombo(cboKey1, cboKey2, cboKey3)
@@ -187,83 +187,83 @@ Partial Public Class OutputItemForm
                 .orgMaxValue = 9999999       '7桁
                 .orgMinValue = -9999999      '7桁
                 '入力フィールドの設定
-                .SetDisplayFields(ReportSettings.gKetaSUR_SYOSU_DISP, ",")
+                .SetDisplayFields(FK01.gKetaSUR_SYOSU_DISP, ",")
                 '入力項目に対するフィールドのマッチング
                 .AllowDeleteToNull = True
                 ' The decimal places come from gKetaSUR_SYOSU_DISP for both display and input, so
                 ' typed and shown precision match. With 2 places, 1234567.89 shows as
                 ' 1,234,567.89.
-                .SetInputFields(7, ReportSettings.gKetaSUR_SYOSU_DISP, "")       '入力桁数：  7桁
+                .SetInputFields(7, FK01.gKetaSUR_SYOSU_DISP, "")       '入力桁数：  7桁
             End With
             With txtHd_InsuTo
                 '最大値、最小値の設定
                 .orgMaxValue = 9999999       '7桁
                 .orgMinValue = -9999999      '7桁
                 '入力フィールドの設定
-                .SetDisplayFields(ReportSettings.gKetaSUR_SYOSU_DISP, ",")
+                .SetDisplayFields(FK01.gKetaSUR_SYOSU_DISP, ",")
                 '入力項目に対するフィールドのマッチング
                 .AllowDeleteToNull = True
-                .SetInputFields(7, ReportSettings.gKetaSUR_SYOSU_DISP, "")       '入力桁数：  7桁
+                .SetInputFields(7, FK01.gKetaSUR_SYOSU_DISP, "")       '入力桁数：  7桁
             End With
             With txtK_InsuFr
                 '最大値、最小値の設定
                 .orgMaxValue = 9999999       '7桁
                 .orgMinValue = -9999999      '7桁
                 '入力フィールドの設定
-                .SetDisplayFields(ReportSettings.gKetaSUR_SYOSU_DISP, ",")
+                .SetDisplayFields(FK01.gKetaSUR_SYOSU_DISP, ",")
                 '入力項目に対するフィールドのマッチング
                 .AllowDeleteToNull = True
-                .SetInputFields(7, ReportSettings.gKetaSUR_SYOSU_DISP, "")       '入力桁数：  7桁
+                .SetInputFields(7, FK01.gKetaSUR_SYOSU_DISP, "")       '入力桁数：  7桁
             End With
             With txtK_InsuTo
                 '最大値、最小値の設定
                 .orgMaxValue = 9999999       '7桁
                 .orgMinValue = -9999999      '7桁
                 '入力フィールドの設定
-                .SetDisplayFields(ReportSettings.gKetaSUR_SYOSU_DISP, ",")
+                .SetDisplayFields(FK01.gKetaSUR_SYOSU_DISP, ",")
                 '入力項目に対するフィールドのマッチング
                 .AllowDeleteToNull = True
-                .SetInputFields(7, ReportSettings.gKetaSUR_SYOSU_DISP, "")       '入力桁数：  7桁
+                .SetInputFields(7, FK01.gKetaSUR_SYOSU_DISP, "")       '入力桁数：  7桁
             End With
             With txtZ_InsuFr
                 '最大値、最小値の設定
                 .orgMaxValue = 9999999       '7桁
                 .orgMinValue = -9999999      '7桁
                 '入力フィールドの設定
-                .SetDisplayFields(ReportSettings.gKetaSUR_SYOSU_DISP, ",")
+                .SetDisplayFields(FK01.gKetaSUR_SYOSU_DISP, ",")
                 '入力項目に対するフィールドのマッチング
                 .AllowDeleteToNull = True
-                .SetInputFields(7, ReportSettings.gKetaSUR_SYOSU_DISP, "")       '入力桁数：  7桁
+                .SetInputFields(7, FK01.gKetaSUR_SYOSU_DISP, "")       '入力桁数：  7桁
             End With
             With txtZ_InsuTo
                 '最大値、最小値の設定
                 .orgMaxValue = 9999999       '7桁
                 .orgMinValue = -9999999      '7桁
                 '入力フィールドの設定
-                .SetDisplayFields(ReportSettings.gKetaSUR_SYOSU_DISP, ",")
+                .SetDisplayFields(FK01.gKetaSUR_SYOSU_DISP, ",")
                 '入力項目に対するフィールドのマッチング
                 .AllowDeleteToNull = True
-                .SetInputFields(7, ReportSettings.gKetaSUR_SYOSU_DISP, "")       '入力桁数：  7桁
+                .SetInputFields(7, FK01.gKetaSUR_SYOSU_DISP, "")       '入力桁数：  7桁
             End With
             With txtN_InsuFr
                 '最大値、最小値の設定
                 .orgMaxValue = 9999999       '7桁
                 .orgMinValue = -9999999      '7桁
                 '入力フィールドの設定
-                .SetDisplayFields(ReportSettings.gKetaSUR_SYOSU_DISP, ",")
+                .SetDisplayFields(FK01.gKetaSUR_SYOSU_DISP, ",")
                 '入力項目に対するフィールドのマッチング
                 .AllowDeleteToNull = True
-                .SetInputFields(7, ReportSettings.gKetaSUR_SYOSU_DISP, "")       '入力桁数：  7桁
+                .SetInputFields(7, FK01.gKetaSUR_SYOSU_DISP, "")       '入力桁数：  7桁
             End With
             With txtN_InsuTo
                 '最大値、最小値の設定
                 .orgMaxValue = 9999999       '7桁
                 .orgMinValue = -9999999      '7桁
                 '入力フィールドの設定
-                .SetDisplayFields(ReportSettings.gKetaSUR_SYOSU_DISP, ",")
+                .SetDisplayFields(FK01.gKetaSUR_SYOSU_DISP, ",")
                 '入力項目に対するフィールドのマッチング
                 .AllowDeleteToNull = True
-                .SetInputFields(7, ReportSettings.gKetaSUR_SYOSU_DISP, "")       '入力桁数：  7桁
+                .SetInputFields(7, FK01.gKetaSUR_SYOSU_DISP, "")       '入力桁数：  7桁
             End With
 
             '数量(Max9桁)・単価(Max9桁)
@@ -272,102 +272,102 @@ Partial Public Class OutputItemForm
                 .orgMaxValue = 999999999       '9桁
                 .orgMinValue = -999999999      '9桁
                 '入力フィールドの設定
-                .SetDisplayFields(ReportSettings.gKetaTANKA_SYOSU_DISP, ",")
+                .SetDisplayFields(FK01.gKetaTANKA_SYOSU_DISP, ",")
                 '入力項目に対するフィールドのマッチング
                 .AllowDeleteToNull = True
                 ' Unit prices allow 9 integer digits, with decimals from gKetaTANKA_SYOSU_DISP for
                 ' both display and input. The range is -999,999,999 to 999,999,999.
-                .SetInputFields(9, ReportSettings.gKetaTANKA_SYOSU_DISP, "")       '入力桁数：  9桁
+                .SetInputFields(9, FK01.gKetaTANKA_SYOSU_DISP, "")       '入力桁数：  9桁
             End With
             With txtHd_InsuTankaTo
                 '最大値、最小値の設定
                 .orgMaxValue = 999999999       '9桁
                 .orgMinValue = -999999999      '9桁
                 '入力フィールドの設定
-                .SetDisplayFields(ReportSettings.gKetaTANKA_SYOSU_DISP, ",")
+                .SetDisplayFields(FK01.gKetaTANKA_SYOSU_DISP, ",")
                 '入力項目に対するフィールドのマッチング
                 .AllowDeleteToNull = True
-                .SetInputFields(9, ReportSettings.gKetaTANKA_SYOSU_DISP, "")       '入力桁数：  9桁
+                .SetInputFields(9, FK01.gKetaTANKA_SYOSU_DISP, "")       '入力桁数：  9桁
             End With
             With txtHd_JurTankaFr
                 '最大値、最小値の設定
                 .orgMaxValue = 999999999       '9桁
                 .orgMinValue = -999999999      '9桁
                 '入力フィールドの設定
-                .SetDisplayFields(ReportSettings.gKetaTANKA_SYOSU_DISP, ",")
+                .SetDisplayFields(FK01.gKetaTANKA_SYOSU_DISP, ",")
                 '入力項目に対するフィールドのマッチング
                 .AllowDeleteToNull = True
-                .SetInputFields(9, ReportSettings.gKetaTANKA_SYOSU_DISP, "")       '入力桁数：  9桁
+                .SetInputFields(9, FK01.gKetaTANKA_SYOSU_DISP, "")       '入力桁数：  9桁
             End With
             With txtHd_JurTankaTo
                 '最大値、最小値の設定
                 .orgMaxValue = 999999999       '9桁
                 .orgMinValue = -999999999      '9桁
                 '入力フィールドの設定
-                .SetDisplayFields(ReportSettings.gKetaTANKA_SYOSU_DISP, ",")
+                .SetDisplayFields(FK01.gKetaTANKA_SYOSU_DISP, ",")
                 '入力項目に対するフィールドのマッチング
                 .AllowDeleteToNull = True
-                .SetInputFields(9, ReportSettings.gKetaTANKA_SYOSU_DISP, "")       '入力桁数：  9桁
+                .SetInputFields(9, FK01.gKetaTANKA_SYOSU_DISP, "")       '入力桁数：  9桁
             End With
             With txtK_TankaFr
                 '最大値、最小値の設定
                 .orgMaxValue = 999999999       '9桁
                 .orgMinValue = -999999999      '9桁
                 '入力フィールドの設定
-                .SetDisplayFields(ReportSettings.gKetaTANKA_SYOSU_DISP, ",")
+                .SetDisplayFields(FK01.gKetaTANKA_SYOSU_DISP, ",")
                 '入力項目に対するフィールドのマッチング
                 .AllowDeleteToNull = True
-                .SetInputFields(9, ReportSettings.gKetaTANKA_SYOSU_DISP, "")       '入力桁数：  9桁
+                .SetInputFields(9, FK01.gKetaTANKA_SYOSU_DISP, "")       '入力桁数：  9桁
             End With
             With txtK_TankaTo
                 '最大値、最小値の設定
                 .orgMaxValue = 999999999       '9桁
                 .orgMinValue = -999999999      '9桁
                 '入力フィールドの設定
-                .SetDisplayFields(ReportSettings.gKetaTANKA_SYOSU_DISP, ",")
+                .SetDisplayFields(FK01.gKetaTANKA_SYOSU_DISP, ",")
                 '入力項目に対するフィールドのマッチング
                 .AllowDeleteToNull = True
-                .SetInputFields(9, ReportSettings.gKetaTANKA_SYOSU_DISP, "")       '入力桁数：  9桁
+                .SetInputFields(9, FK01.gKetaTANKA_SYOSU_DISP, "")       '入力桁数：  9桁
             End With
             With txtZ_TankaFr
                 '最大値、最小値の設定
                 .orgMaxValue = 999999999       '9桁
                 .orgMinValue = -999999999      '9桁
                 '入力フィールドの設定
-                .SetDisplayFields(ReportSettings.gKetaTANKA_SYOSU_DISP, ",")
+                .SetDisplayFields(FK01.gKetaTANKA_SYOSU_DISP, ",")
                 '入力項目に対するフィールドのマッチング
                 .AllowDeleteToNull = True
-                .SetInputFields(9, ReportSettings.gKetaTANKA_SYOSU_DISP, "")       '入力桁数：  9桁
+                .SetInputFields(9, FK01.gKetaTANKA_SYOSU_DISP, "")       '入力桁数：  9桁
             End With
             With txtZ_TankaTo
                 '最大値、最小値の設定
                 .orgMaxValue = 999999999       '9桁
                 .orgMinValue = -999999999      '9桁
                 '入力フィールドの設定
-                .SetDisplayFields(ReportSettings.gKetaTANKA_SYOSU_DISP, ",")
+                .SetDisplayFields(FK01.gKetaTANKA_SYOSU_DISP, ",")
                 '入力項目に対するフィールドのマッチング
                 .AllowDeleteToNull = True
-                .SetInputFields(9, ReportSettings.gKetaTANKA_SYOSU_DISP, "")       '入力桁数：  9桁
+                .SetInputFields(9, FK01.gKetaTANKA_SYOSU_DISP, "")       '入力桁数：  9桁
             End With
             With txtN_TankaFr
                 '最大値、最小値の設定
                 .orgMaxValue = 999999999       '9桁
                 .orgMinValue = -999999999      '9桁
                 '入力フィールドの設定
-                .SetDisplayFields(ReportSettings.gKetaTANKA_SYOSU_DISP, ",")
+                .SetDisplayFields(FK01.gKetaTANKA_SYOSU_DISP, ",")
                 '入力項目に対するフィールドのマッチング
                 .AllowDeleteToNull = True
-                .SetInputFields(9, ReportSettings.gKetaTANKA_SYOSU_DISP, "")       '入力桁数：  9桁
+                .SetInputFields(9, FK01.gKetaTANKA_SYOSU_DISP, "")       '入力桁数：  9桁
             End With
             With txtN_TankaTo
                 '最大値、最小値の設定
                 .orgMaxValue = 999999999       '9桁
                 .orgMinValue = -999999999      '9桁
                 '入力フィールドの設定
-                .SetDisplayFields(ReportSettings.gKetaTANKA_SYOSU_DISP, ",")
+                .SetDisplayFields(FK01.gKetaTANKA_SYOSU_DISP, ",")
                 '入力項目に対するフィールドのマッチング
                 .AllowDeleteToNull = True
-                .SetInputFields(9, ReportSettings.gKetaTANKA_SYOSU_DISP, "")       '入力桁数：  9桁
+                .SetInputFields(9, FK01.gKetaTANKA_SYOSU_DISP, "")       '入力桁数：  9桁
             End With
 
             '金額(Max10桁)
@@ -628,7 +628,7 @@ Partial Public Class OutputItemForm
             strPrinterNm = ""
             strZenkaiPrinter = ""
             '前回指定プリンタ名をセットする
-            result = IniFileAccess.Com05_IniGet(ReportSettings.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", strIniPrinterNm)
+            result = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", strIniPrinterNm)
             ' The section is the form name with "002" changed to "001", the same section
             ' btnOk_Click writes to, so the read and the write stay paired. A failed read or a
             ' blank value leaves strZenkaiPrinter empty.
@@ -639,10 +639,10 @@ Partial Public Class OutputItemForm
 
             ' The stored name goes through Com02_CheckWanPrinter. Only a non-empty result is used
             ' to preselect the list below.
-            strWanPrinterNm = ReportCommon.Com02_CheckWanPrinter(strZenkaiPrinter, "", False)
+            strWanPrinterNm = Com02.Com02_CheckWanPrinter(strZenkaiPrinter, "", False)
 
             'プリンタ名をセットする
-            prINI001 = ComboBoxHelper.FK04_GetPrinter(strPrinterNm)
+            prINI001 = FK04.FK04_GetPrinter(strPrinterNm)
             ' Each printer name is added as both display text and value. An empty array leaves the
             ' list empty.
             For i As Integer = 0 To prINI001.Length - 1
@@ -650,9 +650,9 @@ Partial Public Class OutputItemForm
             Next
 
             If strWanPrinterNm <> "" Then
-                ComboBoxHelper.FK04_GetComboSelectIndex(cboPrinter, strWanPrinterNm, True, 0, 1)
+                FK04.FK04_GetComboSelectIndex(cboPrinter, strWanPrinterNm, True, 0, 1)
             Else
-                ComboBoxHelper.FK04_GetComboSelectIndex(cboPrinter, strPrinterNm, True, 0, 1)
+                FK04.FK04_GetComboSelectIndex(cboPrinter, strPrinterNm, True, 0, 1)
 
                 ' When nothing matched, the first printer is selected. On this path a non-empty
                 ' list therefore always has a selection, which the OK handler reads through
@@ -734,7 +734,7 @@ Partial Public Class OutputItemForm
         '　備考          ：
         '－－－－－－－－－－－－－－－－－－－－－－－－－－－－
         ' コンボボックスドロップ中？
-        If ControlDefaults.GetCustomControlIsDroppedDown(Me.ActiveControl) = True Then
+        If CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) = True Then
             ' While a drop-down list is open, Enter and Esc belong to the list, so the form
             ' neither moves focus nor cancels.
             Exit Sub
@@ -856,7 +856,7 @@ Partial Public Class OutputItemForm
             End If
 
             '前回指定プリンタ選択をIniファイルに設定する
-            IniFileAccess.Com05_IniSet(ReportSettings.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", cboPrinter.SelectedItem.Text)
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", cboPrinter.SelectedItem.Text)
 
             ' DialogResult is set before Close so the caller sees OK. A modal form closed without
             ' it reports Cancel.

@@ -52,7 +52,7 @@ Partial Class OutputItemForm
         Me.txtKanseihinCd.orgNeedKeyDownSansyo = True
         Me.txtKanseihinCd.orgNeedValidCheck = True
         Me.txtKanseihinCd.orgNeedZaikoYou = False
-        Me.txtKanseihinCd.orgSiyoFlg = FK02.UsageFlag.SiyoAll
+        Me.txtKanseihinCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtKanseihinCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Hin
         Me.txtKanseihinCd.Size = New System.Drawing.Size(175, 19)
         Me.txtKanseihinCd.TabIndex = 7
@@ -217,7 +217,7 @@ Partial Class OutputItemForm
         Me.txtInpman.orgNeedKeyDownSansyo = True
         Me.txtInpman.orgNeedValidCheck = True
         Me.txtInpman.orgNeedZaikoYou = False
-        Me.txtInpman.orgSiyoFlg = FK02.UsageFlag.SiyoAll
+        Me.txtInpman.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtInpman.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Tanto
         Me.txtInpman.Size = New System.Drawing.Size(55, 19)
         Me.txtInpman.TabIndex = 29
@@ -741,7 +741,7 @@ Partial Class OutputItemForm
         Me.txtTanCd.orgNeedKeyDownSansyo = True
         Me.txtTanCd.orgNeedValidCheck = True
         Me.txtTanCd.orgNeedZaikoYou = False
-        Me.txtTanCd.orgSiyoFlg = FK02.UsageFlag.SiyoAll
+        Me.txtTanCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTanCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Tanto
         Me.txtTanCd.Size = New System.Drawing.Size(55, 19)
         Me.txtTanCd.TabIndex = 16
@@ -954,7 +954,7 @@ Partial Class OutputItemForm
         Me.txtN_SoukoCd.orgNeedKeyDownSansyo = True
         Me.txtN_SoukoCd.orgNeedValidCheck = True
         Me.txtN_SoukoCd.orgNeedZaikoYou = False
-        Me.txtN_SoukoCd.orgSiyoFlg = FK02.UsageFlag.SiyoAll
+        Me.txtN_SoukoCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtN_SoukoCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Souko
         Me.txtN_SoukoCd.Size = New System.Drawing.Size(55, 19)
         Me.txtN_SoukoCd.TabIndex = 30
@@ -1004,7 +1004,7 @@ Partial Class OutputItemForm
         Me.txtZ_SoukoCd.orgNeedKeyDownSansyo = True
         Me.txtZ_SoukoCd.orgNeedValidCheck = True
         Me.txtZ_SoukoCd.orgNeedZaikoYou = False
-        Me.txtZ_SoukoCd.orgSiyoFlg = FK02.UsageFlag.SiyoAll
+        Me.txtZ_SoukoCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtZ_SoukoCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Souko
         Me.txtZ_SoukoCd.Size = New System.Drawing.Size(55, 19)
         Me.txtZ_SoukoCd.TabIndex = 17

@@ -460,7 +460,7 @@ Partial Public Class OutputItemForm
                     lblKoumokuGoukei.Dock = DockStyle.Fill
 
                     pnlKoumokuGoukei.Visible = True
-                    chkKaiPage.BackColor = ControlDefaults.lockedBackColor
+                    chkKaiPage.BackColor = CtlDef.lockedBackColor
                     chkKaiPage.Enabled = False
                     chkKaiPage.Checked = False
 

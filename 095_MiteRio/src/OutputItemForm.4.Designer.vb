@@ -951,7 +951,7 @@ Partial Class OutputItemForm
         Me.txtHinCd.orgNeedKeyDownSansyo = True
         Me.txtHinCd.orgNeedValidCheck = True
         Me.txtHinCd.orgNeedZaikoYou = False
-        Me.txtHinCd.orgSiyoFlg = FK02.UsageFlag.SiyoAll
+        Me.txtHinCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Hin
         Me.txtHinCd.Size = New System.Drawing.Size(175, 19)
         Me.txtHinCd.TabIndex = 0

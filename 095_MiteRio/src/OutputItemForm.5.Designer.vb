@@ -21,7 +21,7 @@ Partial Class OutputItemForm
         Me.txtSirskCd.orgNeedKeyDownSansyo = True
         Me.txtSirskCd.orgNeedValidCheck = True
         Me.txtSirskCd.orgNeedZaikoYou = False
-        Me.txtSirskCd.orgSiyoFlg = FK02.UsageFlag.SiyoAll
+        Me.txtSirskCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtSirskCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Sirsk
         Me.txtSirskCd.Size = New System.Drawing.Size(126, 19)
         Me.txtSirskCd.TabIndex = 46
@@ -61,7 +61,7 @@ Partial Class OutputItemForm
         Me.txtK_SoukoCd.orgNeedKeyDownSansyo = True
         Me.txtK_SoukoCd.orgNeedValidCheck = True
         Me.txtK_SoukoCd.orgNeedZaikoYou = False
-        Me.txtK_SoukoCd.orgSiyoFlg = FK02.UsageFlag.SiyoAll
+        Me.txtK_SoukoCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtK_SoukoCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Souko
         Me.txtK_SoukoCd.Size = New System.Drawing.Size(55, 19)
         Me.txtK_SoukoCd.TabIndex = 4
@@ -539,7 +539,7 @@ Partial Class OutputItemForm
         Me.txtKeijouCd.orgNeedKeyDownSansyo = True
         Me.txtKeijouCd.orgNeedValidCheck = True
         Me.txtKeijouCd.orgNeedZaikoYou = False
-        Me.txtKeijouCd.orgSiyoFlg = FK02.UsageFlag.SiyoAll
+        Me.txtKeijouCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtKeijouCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Keijou
         Me.txtKeijouCd.Size = New System.Drawing.Size(55, 19)
         Me.txtKeijouCd.TabIndex = 46
@@ -570,7 +570,7 @@ Partial Class OutputItemForm
         Me.txtKousyuCd.orgNeedKeyDownSansyo = True
         Me.txtKousyuCd.orgNeedValidCheck = True
         Me.txtKousyuCd.orgNeedZaikoYou = False
-        Me.txtKousyuCd.orgSiyoFlg = FK02.UsageFlag.SiyoAll
+        Me.txtKousyuCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtKousyuCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Kousyu
         Me.txtKousyuCd.Size = New System.Drawing.Size(55, 19)
         Me.txtKousyuCd.TabIndex = 22
@@ -659,7 +659,7 @@ Partial Class OutputItemForm
         Me.txtHinBnrCd6.orgNeedKeyDownSansyo = True
         Me.txtHinBnrCd6.orgNeedValidCheck = True
         Me.txtHinBnrCd6.orgNeedZaikoYou = False
-        Me.txtHinBnrCd6.orgSiyoFlg = FK02.UsageFlag.SiyoAll
+        Me.txtHinBnrCd6.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinBnrCd6.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr6
         Me.txtHinBnrCd6.Size = New System.Drawing.Size(55, 19)
         Me.txtHinBnrCd6.TabIndex = 21
@@ -699,7 +699,7 @@ Partial Class OutputItemForm
         Me.txtHinBnrCd5.orgNeedKeyDownSansyo = True
         Me.txtHinBnrCd5.orgNeedValidCheck = True
         Me.txtHinBnrCd5.orgNeedZaikoYou = False
-        Me.txtHinBnrCd5.orgSiyoFlg = FK02.UsageFlag.SiyoAll
+        Me.txtHinBnrCd5.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinBnrCd5.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr5
         Me.txtHinBnrCd5.Size = New System.Drawing.Size(55, 19)
         Me.txtHinBnrCd5.TabIndex = 20
@@ -739,7 +739,7 @@ Partial Class OutputItemForm
         Me.txtHinBnrCd4.orgNeedKeyDownSansyo = True
         Me.txtHinBnrCd4.orgNeedValidCheck = True
         Me.txtHinBnrCd4.orgNeedZaikoYou = False
-        Me.txtHinBnrCd4.orgSiyoFlg = FK02.UsageFlag.SiyoAll
+        Me.txtHinBnrCd4.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinBnrCd4.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr4
         Me.txtHinBnrCd4.Size = New System.Drawing.Size(55, 19)
         Me.txtHinBnrCd4.TabIndex = 19
@@ -809,7 +809,7 @@ Partial Class OutputItemForm
         Me.txtHinBnrCd3.orgNeedKeyDownSansyo = True
         Me.txtHinBnrCd3.orgNeedValidCheck = True
         Me.txtHinBnrCd3.orgNeedZaikoYou = False
-        Me.txtHinBnrCd3.orgSiyoFlg = FK02.UsageFlag.SiyoAll
+        Me.txtHinBnrCd3.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinBnrCd3.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr3
         Me.txtHinBnrCd3.Size = New System.Drawing.Size(55, 19)
         Me.txtHinBnrCd3.TabIndex = 18
@@ -849,7 +849,7 @@ Partial Class OutputItemForm
         Me.txtHinBnrCd2.orgNeedKeyDownSansyo = True
         Me.txtHinBnrCd2.orgNeedValidCheck = True
         Me.txtHinBnrCd2.orgNeedZaikoYou = False
-        Me.txtHinBnrCd2.orgSiyoFlg = FK02.UsageFlag.SiyoAll
+        Me.txtHinBnrCd2.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinBnrCd2.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr2
         Me.txtHinBnrCd2.Size = New System.Drawing.Size(55, 19)
         Me.txtHinBnrCd2.TabIndex = 17
@@ -1027,7 +1027,7 @@ Partial Class OutputItemForm
         Me.txtHinBnrCd1.orgNeedKeyDownSansyo = True
         Me.txtHinBnrCd1.orgNeedValidCheck = True
         Me.txtHinBnrCd1.orgNeedZaikoYou = False
-        Me.txtHinBnrCd1.orgSiyoFlg = FK02.UsageFlag.SiyoAll
+        Me.txtHinBnrCd1.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinBnrCd1.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr1
         Me.txtHinBnrCd1.Size = New System.Drawing.Size(55, 19)
         Me.txtHinBnrCd1.TabIndex = 16

@@ -161,7 +161,7 @@ Partial Public Class OutputItemForm
         Try
             ' A non-zero return from BeginTrans means no transaction was opened, so blnBeginTran
             ' stays False and no rollback is tried.
-            If AppGlobals.gcnnMain.BeginTrans <> 0 Then
+            If FK01.gcnnMain.BeginTrans <> 0 Then
                 strErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Try
             End If
@@ -171,7 +171,7 @@ Partial Public Class OutputItemForm
             If CellDefinitions.SaveUserJoken(PI_JokenNm, PI_Joken, strErrMsg) < 0 Then
                 Exit Try
             End If
-            Call AppGlobals.gcnnMain.Commit()
+            Call FK01.gcnnMain.Commit()
             blnBeginTran = False
 
             intRtn = 0
@@ -184,7 +184,7 @@ Partial Public Class OutputItemForm
             ' success. After Commit, blnBeginTran is already False, so a committed save is never
             ' rolled back.
             If intRtn <> 0 And blnBeginTran Then
-                Call AppGlobals.gcnnMain.RollBack()
+                Call FK01.gcnnMain.RollBack()
                 blnBeginTran = False
             End If
 
@@ -302,7 +302,7 @@ Partial Public Class OutputItemForm
         Dim strErrMsg As String = ""
         Dim intSansyoCnt As Integer
         Dim objText As Ctl_GcColorText
-        Dim lstSansyo As List(Of OrderNoLookup.OrderNoLookupRow)
+        Dim lstSansyo As List(Of OrderLookup.OrderRecord)
 
         Try
             objText = sender
@@ -310,16 +310,16 @@ Partial Public Class OutputItemForm
                 Exit Try
             End If
 
-            lstSansyo = New List(Of OrderNoLookup.OrderNoLookupRow)
+            lstSansyo = New List(Of OrderLookup.OrderRecord)
 
             '照会
             Select Case e.KeyCode
                 Case Keys.F4, Keys.Space
                     e.Handled = True
 
-                    intSansyoCnt = OrderNoLookup.ShowSansyo(Me, lstSansyo _
-                                        , OrderNoLookup.genmFK03InitialCond_SyukkaFl.Any, False, False _
-                                        , OrderNoLookup.genmFK03JyuInitialCond_LogData.OutOfUse _
+                    intSansyoCnt = OrderLookup.ShowSansyo(Me, lstSansyo _
+                                        , OrderLookup.genmFK03InitialCond_SyukkaFl.Any, False, False _
+                                        , OrderLookup.genmFK03JyuInitialCond_LogData.OutOfUse _
                                         , False)
 
                     ' Same rule as the slip lookup: 0 means a row was picked, and only the first
@@ -786,10 +786,10 @@ Partial Public Class OutputItemForm
     Private Sub btnSelectOutput_Click(ByVal sender As Object, ByVal e As EventArgs) _
                                                                     Handles btnSelectOutput.Click
 
-        Dim frm As KoumokuSelectForm
+        Dim frm As FRM_LZ61_003
         Dim shtSpd As SheetView
 
-        frm = New KoumokuSelectForm
+        frm = New FRM_LZ61_003
 
         If frm.ShowDialog() = Windows.Forms.DialogResult.OK Then
             shtSpd = Me.spdOutputItem.ActiveSheet
@@ -971,7 +971,7 @@ Partial Public Class OutputItemForm
 
         Try
             '印刷列幅情報クリア
-            Call IniFileAccess.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, "生産明細表_" & m_curJoken.JokenNm & "_幅", Nothing, "")
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, "生産明細表_" & m_curJoken.JokenNm & "_幅", Nothing, "")
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
             strErrMsg = ex.Message & vbCrLf & vbCrLf & st.GetMethod.ReflectedType.ToString() & vbCrLf & st.GetMethod.Name
@@ -990,7 +990,7 @@ Partial Public Class OutputItemForm
             ' The template opens only when the design sheet name box is not blank. The file is
             ' opened by path, so the program associated with it in Windows handles it.
             If Trim(Me.txtDesignSheetNm.Text) <> "" Then
-                Call Process.Start(AppGlobals.gstrXlsDirNm & "\" & m_ExcelTemplateNm)
+                Call Process.Start(FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm)
             End If
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)

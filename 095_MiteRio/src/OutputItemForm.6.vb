@@ -42,12 +42,12 @@ Partial Public Class OutputItemForm
     '============================================================================================
     Private Sub cboJoken_DropDownOpening(sender As Object, e As GrapeCity.Win.Editors.DropDownOpeningEventArgs) Handles cboJoken.DropDownOpening
         Dim strMSG As String = ""
-        Dim frmLZ61_Join As JokenDialog = Nothing
+        Dim frmLZ61_Join As FRM_FK12_002 = Nothing
         Try
             ' Cancelling stops the combo's own list from opening; the condition dialog is shown in
             ' its place.
             e.Cancel = True
-            frmLZ61_Join = New JokenDialog(Me.cboJoken.Text, MDL_LZ61_Main.m_defaultJoken)
+            frmLZ61_Join = New FRM_FK12_002(Me.cboJoken.Text, MDL_LZ61_Main.m_defaultJoken)
             If frmLZ61_Join.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
                 JokenSelectChanged(frmLZ61_Join.m_SelectedNm)
             End If

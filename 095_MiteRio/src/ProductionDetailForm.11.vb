@@ -6,7 +6,7 @@ Imports VBReport.Viewer
 Imports GrapeCity.Win.Editors
 
 Partial Public Class ProductionDetailForm
-    Inherits MiteRio.BaseReportForm
+    Inherits MiteRio.FRM_COM01_001
 
     ''' <summary>
     ''' Initialize resets all twelve totals to zero so that one instance can be reused.
@@ -84,31 +84,30 @@ Partial Public Class ProductionDetailForm
 
             ' A fixed name in the temp folder, overwritten on each run (append = False) in
             ' Shift_JIS.
-            Dim strFileNm As String = ReportSettings.gstrMyTmpDirNm & "\\" & "wk_生産明細表ExpFmt.txt"
+            Dim strFileNm As String = FK01.gstrMyTmpDirNm & "\\" & "wk_生産明細表ExpFmt.txt"
             Dim intColIdx As Integer
 
             '出力ファイル設定
             Using objStreamWriter As New IO.StreamWriter(strFileNm, False, System.Text.Encoding.GetEncoding("shift_jis"))
 
                 '1行目:シート名 
-                objStreamWriter.WriteLine(ExportColumns.gstrFK12_ExportFileNm)
+                objStreamWriter.WriteLine(FK12.gstrFK12_ExportFileNm)
 
                 '2行目:列数
-                objStreamWriter.WriteLine(UBound(ExportColumns.gusrFK12_ColSelect) + 1)
+                objStreamWriter.WriteLine(UBound(FK12.gusrFK12_ColSelect) + 1)
 
                 Dim strDataTypeAr As String = ""
                 Dim strSyosuKetaAr As String = ""
-                With ExportColumns
-                    For intColIdx = 0 To UBound(.gusrFK12_ColSelect)
+                    For intColIdx = 0 To UBound(FK12.gusrFK12_ColSelect)
                         If intColIdx <> 0 Then
                             strDataTypeAr = strDataTypeAr & vbTab
                             strSyosuKetaAr = strSyosuKetaAr & vbTab
                         End If
-                        strDataTypeAr = strDataTypeAr & CInt(.gusrFK12_ColSelect(intColIdx).XlsDataType)
-                        If .gusrFK12_ColSelect(intColIdx).SyosuKeta = 0 Then
+                        strDataTypeAr = strDataTypeAr & CInt(FK12.gusrFK12_ColSelect(intColIdx).XlsDataType)
+                        If FK12.gusrFK12_ColSelect(intColIdx).SyosuKeta = 0 Then
                             strSyosuKetaAr = strSyosuKetaAr & ""    '小数桁なしならば""にする
                         Else
-                            strSyosuKetaAr = strSyosuKetaAr & .gusrFK12_ColSelect(intColIdx).SyosuKeta
+                            strSyosuKetaAr = strSyosuKetaAr & FK12.gusrFK12_ColSelect(intColIdx).SyosuKeta
                         End If
                     Next
 
@@ -117,7 +116,6 @@ Partial Public Class ProductionDetailForm
 
                     '4行目:書式配列
                     objStreamWriter.WriteLine(strSyosuKetaAr)
-                End With
 
             End Using
 
@@ -153,7 +151,7 @@ Partial Public Class ProductionDetailForm
             ' Column 0 is skipped, and each key is the column index minus 1. For example, with
             ' condition "A", grid column 3 is saved in section "生産明細表_A_幅" under key "2".
             For intColumnIndex = 1 To (spdMain.ActiveSheet.ColumnCount - 1)
-                Call IniFileAccess.Com05_IniSet(ReportSettings.gstrMyPgIniFullPath, "生産明細表_" & MDL_LZ61_Main.m_curJoken.JokenNm & "_幅", CStr(intColumnIndex - 1), spdMain.ActiveSheet.Columns(intColumnIndex).Width.ToString())
+                Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, "生産明細表_" & MDL_LZ61_Main.m_curJoken.JokenNm & "_幅", CStr(intColumnIndex - 1), spdMain.ActiveSheet.Columns(intColumnIndex).Width.ToString())
             Next
 
         Catch ex As Exception
@@ -186,7 +184,7 @@ Partial Public Class ProductionDetailForm
 
             PO_ErrMsg = ""
 
-            Dim strFileNm As String = ReportSettings.gstrMyTmpDirNm & "\\" & "wk_生産明細表ExpData.txt"
+            Dim strFileNm As String = FK01.gstrMyTmpDirNm & "\\" & "wk_生産明細表ExpData.txt"
             Dim intColIdx As Integer
             Dim intArIdx As Integer
             Dim intDataIdx As Integer
@@ -196,10 +194,10 @@ Partial Public Class ProductionDetailForm
 
                 '見出し行の書込み
                 strLine = ""
-                For intArIdx = 0 To UBound(ExportColumns.gusrFK12_ColSelect)
+                For intArIdx = 0 To UBound(FK12.gusrFK12_ColSelect)
                     If intArIdx <> 0 Then strLine = strLine & vbTab
 
-                    strLine = strLine & ExportColumns.gusrFK12_ColSelect(intArIdx).JpnColNm
+                    strLine = strLine & FK12.gusrFK12_ColSelect(intArIdx).JpnColNm
                 Next
                 objStreamWriter.WriteLine(strLine)
 
@@ -212,7 +210,7 @@ Partial Public Class ProductionDetailForm
                 For intColIdx = 0 To p_objTable.Rows.Count - 1
                     strLine = ""
 
-                    For intArIdx = 0 To UBound(ExportColumns.gusrFK12_ColSelect)
+                    For intArIdx = 0 To UBound(FK12.gusrFK12_ColSelect)
                         If intArIdx <> 0 Then strLine = strLine & vbTab
 
                         ' Each export column reads table column index plus 2, so the first two
@@ -222,16 +220,16 @@ Partial Public Class ProductionDetailForm
                         ' Select Case True takes the first case that holds. A general-type column
                         ' with a format string is formatted even if its name is SIME_YMD.
                         Select Case True
-                            Case (ExportColumns.gusrFK12_ColSelect(intArIdx).XlsDataType = ExportColumns.enmExpExcelFormat.xlGeneral) And (ExportColumns.gusrFK12_ColSelect(intArIdx).FormatStr <> "")       '書式指定あり
+                            Case (FK12.gusrFK12_ColSelect(intArIdx).XlsDataType = FK12.enmExpExcelFormat.xlGeneral) And (FK12.gusrFK12_ColSelect(intArIdx).FormatStr <> "")       '書式指定あり
                                 If Not p_objTable.Rows.Item(intColIdx).IsNull(intDataIdx) Then
-                                    strLine = strLine & Format(p_objTable.Rows.Item(intColIdx).Item(intDataIdx), ExportColumns.gusrFK12_ColSelect(intArIdx).FormatStr)
+                                    strLine = strLine & Format(p_objTable.Rows.Item(intColIdx).Item(intDataIdx), FK12.gusrFK12_ColSelect(intArIdx).FormatStr)
                                 Else
                                     ' A null in a formatted column is written as zero in that
                                     ' format, never as an empty cell.
-                                    strLine = strLine & Format(0, ExportColumns.gusrFK12_ColSelect(intArIdx).FormatStr)
+                                    strLine = strLine & Format(0, FK12.gusrFK12_ColSelect(intArIdx).FormatStr)
                                 End If
-                            Case ExportColumns.gusrFK12_ColSelect(intArIdx).SaveColNm = "SIME_YMD"        '日付YMDは-の形式にする
-                                strLine = strLine & DateFormatHelper.Com06_99toDD(CStr(p_objTable.Rows.Item(intColIdx).Item(intDataIdx)))
+                            Case FK12.gusrFK12_ColSelect(intArIdx).SaveColNm = "SIME_YMD"        '日付YMDは-の形式にする
+                                strLine = strLine & Com06.Com06_99toDD(CStr(p_objTable.Rows.Item(intColIdx).Item(intDataIdx)))
                             Case Else
                                 If Not p_objTable.Rows.Item(intColIdx).IsNull(intDataIdx) Then
                                     ' CRLF inside a value becomes a space so that one table row
@@ -274,14 +272,14 @@ Partial Public Class ProductionDetailForm
 
     Private Sub cboJoken_DropDownOpening(sender As Object, e As DropDownOpeningEventArgs) Handles cboJoken.DropDownOpening
         Dim msMethodNm As String = ""
-        Dim objFrm As JokenDialog = Nothing
+        Dim objFrm As FRM_FK12_002 = Nothing
 
         Try
 
             ' The combo's own list never opens. The choice is made in the dialog instead.
             e.Cancel = True
 
-            objFrm = New JokenDialog(cboJoken.Text, MDL_LZ61_Main.m_defaultJoken)       '2011/02/17 条件名称のDefaultをm_defaultJokenにする仕様へ変更
+            objFrm = New FRM_FK12_002(cboJoken.Text, MDL_LZ61_Main.m_defaultJoken)       '2011/02/17 条件名称のDefaultをm_defaultJokenにする仕様へ変更
 
             If objFrm.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
                 '共通選択画面処理

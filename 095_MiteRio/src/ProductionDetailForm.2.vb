@@ -5,7 +5,7 @@ Imports FarPoint.Win.Spread.CellType
 Imports FarPoint.Win.Spread.Model
 
 Partial Public Class ProductionDetailForm
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 
 #Region "定数、変数"
 
@@ -25,7 +25,7 @@ Partial Public Class ProductionDetailForm
     ''' </summary>
     Private m_preKey() As String = {"", "", "", ""}
     Private m_curKey() As String = {"", "", "", ""}
-    Private m_keyNm() As String = {ReportSettings.gstrKaiRyk, "", "", ""}
+    Private m_keyNm() As String = {FK01.gstrKaiRyk, "", "", ""}
 
 #End Region
 
@@ -47,33 +47,33 @@ Partial Public Class ProductionDetailForm
             pnl1.Dock = DockStyle.Fill
 
             '自身の最大化を制御
-            If IniFileAccess.Com05_IniGet(ReportSettings.gstrMyPgIniFullPath, Me.Name, "WindowState", strRet) = 0 And strRet <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strRet) = 0 And strRet <> "" Then
                 If strRet = CStr(Windows.Forms.FormWindowState.Maximized) Then
                     Me.WindowState = FormWindowState.Maximized
                 ElseIf strRet <> CStr(Windows.Forms.FormWindowState.Minimized) Then
-                    If IniFileAccess.Com05_IniGet(ReportSettings.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strRet) = 0 And strRet <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strRet) = 0 And strRet <> "" Then
                         Me.Width = CInt(strRet)
                     End If
-                    If IniFileAccess.Com05_IniGet(ReportSettings.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strRet) = 0 And strRet <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strRet) = 0 And strRet <> "" Then
                         Me.Height = CInt(strRet)
                     End If
-                    If IniFileAccess.Com05_IniGet(ReportSettings.gstrMyPgIniFullPath, Me.Name, "GamenTop", strRet) = 0 And strRet <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strRet) = 0 And strRet <> "" Then
                         Me.Top = CInt(strRet)
                     End If
-                    If IniFileAccess.Com05_IniGet(ReportSettings.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strRet) = 0 And strRet <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strRet) = 0 And strRet <> "" Then
                         Me.Left = CInt(strRet)
                     End If
                 End If
             End If
 
             ' 帳票プレビュー
-            If IniFileAccess.Com05_IniGet(ReportSettings.gstrMyPgIniFullPath, Me.Name, "Preview", strRet) = 0 And strRet = "0" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", strRet) = 0 And strRet = "0" Then
                 Me.chkPreview.Checked = False
             Else
                 Me.chkPreview.Checked = True
             End If
 
-            MDL_LZ61_Main.m_ExcelTemplateNm = "SeldaFen_ListFmt" + ReportSettings.gstrPgID + "_" + ReportSettings.gstrPgNm + ".xlsx"
+            MDL_LZ61_Main.m_ExcelTemplateNm = "FkHb_ListFmt" + FK01.gstrPgID + "_" + FK01.gstrPgNm + ".xlsx"
 
             ' Docking runs from the back of the z-order forward. Sending pnl1 back first and
             ' pnlTitle last docks the title and footer before the fill panel takes the remaining
@@ -93,18 +93,18 @@ Partial Public Class ProductionDetailForm
             End If
 
             ' 制御権限チェック／終了処理
-            If ReportSettings.FK01_GetKengen(C_URIINP_PGID, ReportSettings.gstrInpMan, m_nKyokaKbn_UriInp, strInitMsg) <> 0 Then
+            If FK01.FK01_GetKengen(C_URIINP_PGID, FK01.gstrInpMan, m_nKyokaKbn_UriInp, strInitMsg) <> 0 Then
                 Exit Sub
             End If
 
             ' 実行ファイルパス名取得
-            Call IniFileAccess.Com05_PathBuild(ReportSettings.gstrExeDirNm, C_URIINP_EXENAME, m_exePath_UriInp)
+            Call Com05.Com05_PathBuild(FK01.gstrExeDirNm, C_URIINP_EXENAME, m_exePath_UriInp)
 
             ' ソートコンボにキー用項目をセット
             Call CellDefinitions.SetSortCombo(cboKey1, cboKey2, cboKey3)
 
             ' 事業所コンボ設定
-            Call ComboBoxHelper.FK04_SetCombo_Jigyou(True, strInitMsg, cboJigyou)
+            Call FK04.FK04_SetCombo_Jigyou(True, strInitMsg, cboJigyou)
 
             ' Cleared first so a second construction does not append the presets again. Index 0 is
             ' the preset passed to ReadZenkaiNm below.
@@ -130,7 +130,7 @@ Partial Public Class ProductionDetailForm
             ' giving yyyyMMdd text.
             txtDenYmdFr.Text = Now.ToString("yyyyMM", System.Globalization.DateTimeFormatInfo.InvariantInfo) + "01" '今月１日
             ' Day "99" is passed instead of working out 28 to 31 here.
-            txtDenYmdTo.Text = DateFormatHelper.Com06_99toDD(Now.ToString("yyyyMM", System.Globalization.DateTimeFormatInfo.InvariantInfo) + "99") '今月末
+            txtDenYmdTo.Text = Com06.Com06_99toDD(Now.ToString("yyyyMM", System.Globalization.DateTimeFormatInfo.InvariantInfo) + "99") '今月末
             txtYoteiYmdFr.Text = ""
             txtYoteiYmdTo.Text = ""
             txtStartYmdFr.Text = ""
@@ -163,12 +163,12 @@ Partial Public Class ProductionDetailForm
         Try
 
             ' 自画面とアクティブ情報更新
-            If ReportSettings.FK01_UpdateActivePG(ReportSettings.gstrPgID, Me.Handle, strInitMsg) < 0 Then
+            If FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, strInitMsg) < 0 Then
                 Exit Sub
             End If
 
             ' ファンクションキー設定
-            ControlDefaults.SetShortcuts(Me, GcShortcut1, Nothing, True)
+            CtlDef.SetShortcuts(Me, GcShortcut1, Nothing, True)
 
             ' Set after the shortcuts so the initial mode applies to the keys just bound.
             Call SubChangeMode(MyMode.Init)

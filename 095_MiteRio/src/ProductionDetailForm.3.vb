@@ -1,7 +1,7 @@
 Imports FarPoint.Win.Spread
 
 Partial Public Class ProductionDetailForm
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 
 #Region "フィールド"
 
@@ -40,8 +40,8 @@ Partial Public Class ProductionDetailForm
         End Try
 
         '初期起動時風景作成
-        Call ReportSettings.FK01_WriteUnyoInfo("LZ61", ReportSettings.gstrInpMan, "ZenkaiJokenNm", cboJoken.SelectedItem.Text, FURI_NAME, True, True, "", "", "", "")
-        Call ReportSettings.FK01_WriteOpeLog("終了", "")
+        Call FK01.FK01_WriteUnyoInfo("LZ61", FK01.gstrInpMan, "ZenkaiJokenNm", cboJoken.SelectedItem.Text, FURI_NAME, True, True, "", "", "", "")
+        Call FK01.FK01_WriteOpeLog("終了", "")
 
         ' Column widths are saved only while the grid is shown.
         If Me.spdMain.Visible Then
@@ -49,17 +49,17 @@ Partial Public Class ProductionDetailForm
         End If
 
         '共通設定の保存
-        IniFileAccess.Com05_IniSet(ReportSettings.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))
-        IniFileAccess.Com05_IniSet(ReportSettings.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))   'ウィンドウ横幅
-        IniFileAccess.Com05_IniSet(ReportSettings.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))   'ウィンドウ高さ
-        IniFileAccess.Com05_IniSet(ReportSettings.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))   'ウィンドウ上位置
-        IniFileAccess.Com05_IniSet(ReportSettings.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))   'ウィンドウ左位置
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))   'ウィンドウ横幅
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))   'ウィンドウ高さ
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))   'ウィンドウ上位置
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))   'ウィンドウ左位置
 
         ' Stored as "1" or "0" under the form's own section, named by Me.Name.
         If chkPreview.Checked Then
-            IniFileAccess.Com05_IniSet(ReportSettings.gstrMyPgIniFullPath, Me.Name, "Preview", "1")
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", "1")
         Else
-            IniFileAccess.Com05_IniSet(ReportSettings.gstrMyPgIniFullPath, Me.Name, "Preview", "0")
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", "0")
         End If
 
 
@@ -72,7 +72,7 @@ Partial Public Class ProductionDetailForm
     Private Sub FRM_LZ61_001_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
 
         ' While a drop-down list is open, F1 is left to that control instead of starting a search.
-        If ControlDefaults.GetCustomControlIsDroppedDown(Me.ActiveControl) = True Then
+        If CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) = True Then
             Exit Sub
         End If
 
@@ -147,24 +147,24 @@ Partial Public Class ProductionDetailForm
                                               CellHorizontalAlignment.Right, CellVerticalAlignment.Center, CellType.LeadingZero.Yes) <> 0 Then Exit Try
 
 
-            If SpdComm.AddNamedStyle_Currency(spdMain, C_STYLENAME_TANKA, ReportSettings.gKetaTANKA_SYOSU_DISP,
+            If SpdComm.AddNamedStyle_Currency(spdMain, C_STYLENAME_TANKA, FK01.gKetaTANKA_SYOSU_DISP,
                                               -999999999.0, 999999999.0,
                                               True, ErrMsg, True, True, True,
                                               CellHorizontalAlignment.Right, CellVerticalAlignment.Center, CellType.LeadingZero.Yes) <> 0 Then Exit Try
 
-            If SpdComm.AddNamedStyle_Currency(spdMain, C_STYLENAME_SUR, ReportSettings.gKetaSUR_SYOSU_DISP,
+            If SpdComm.AddNamedStyle_Currency(spdMain, C_STYLENAME_SUR, FK01.gKetaSUR_SYOSU_DISP,
                                               -9999999.0, 9999999.0,
                                               True, ErrMsg, True, True, True,
                                               CellHorizontalAlignment.Right, CellVerticalAlignment.Center, CellType.LeadingZero.Yes) <> 0 Then Exit Try
 
-            If SpdComm.AddNamedStyle_Currency(spdMain, C_STYLENAME_JUR, ReportSettings.gKetaJUR_SYOSU_DISP,
+            If SpdComm.AddNamedStyle_Currency(spdMain, C_STYLENAME_JUR, FK01.gKetaJUR_SYOSU_DISP,
                                               -9999999.0, 9999999.0,
                                               True, ErrMsg, True, True, True,
                                               CellHorizontalAlignment.Right, CellVerticalAlignment.Center, CellType.LeadingZero.Yes) <> 0 Then Exit Try
 
             ' SUNPOU, TANIJUR and HIJYU start at 0 and use fixed decimals (2, 6, 6). The other
             ' numeric styles are symmetric around zero, and most take their decimals from
-            ' ReportSettings.
+            ' FK01.
             If SpdComm.AddNamedStyle_Currency(spdMain, C_STYLENAME_SUNPOU, 2,
                                               0D, 999999.99,
                                               True, ErrMsg, True, True, True,
@@ -340,11 +340,11 @@ Partial Public Class ProductionDetailForm
             'エラーチェック
             If FncErrCheck() < 0 Then Exit Try
             ''↓ログ
-            ReportSettings.FK01_WriteOpeLog("集計", cboJoken.Text & ", 伝票日付:  " & txtDenYmdFr.Text &
+            FK01.FK01_WriteOpeLog("集計", cboJoken.Text & ", 伝票日付:  " & txtDenYmdFr.Text &
                                   " ～ " & txtDenYmdTo.Text)
 
             '進捗ダイアログ作成
-            m_frmSyori = New ProgressDialog(Me, True, {"データ取得中", "データ表示中"})
+            m_frmSyori = New FRM_COM09_001(Me, True, {"データ取得中", "データ表示中"})
             m_frmSyori.SetBarValue(1, 0, 0)
 
             '一覧表非表示
@@ -447,7 +447,7 @@ Partial Public Class ProductionDetailForm
             spdMain.ActiveSheet.SetActiveCell(0, 0)                                         '2016/11/28 タイムラグ発生で左端行にカーソルが飛ぶ為加筆
             spdMain.ShowActiveCell(VerticalPosition.Nearest, HorizontalPosition.Nearest)                        '2018/06/28 スクロール不可対応
 
-            ReportSettings.FK01_FncToTopGamen(Me.Handle, ErrMsg)
+            FK01.FK01_FncToTopGamen(Me.Handle, ErrMsg)
             ' On success the dialog is closed and cleared here, so the close in Finally runs only
             ' after an error or a cancel.
             m_frmSyori.Close()
@@ -474,7 +474,7 @@ Partial Public Class ProductionDetailForm
             ' re-enabled and the message shown.
             Try
                 If m_frmSyori IsNot Nothing Then
-                    ReportSettings.FK01_FncToTopGamen(Me.Handle, "")
+                    FK01.FK01_FncToTopGamen(Me.Handle, "")
                     m_frmSyori.Close()
                     m_frmSyori = Nothing
                 End If
@@ -703,7 +703,7 @@ Partial Public Class ProductionDetailForm
                         m_keyNm(i) = CType(PI_Row(m_curJoken.ColNm_KeyRm(i)), String).Substring(0, 4) & "年" &
                                      CType(PI_Row(m_curJoken.ColNm_KeyRm(i)), String).Substring(4, 2) & "月"
                     Else
-                        m_keyNm(i) = DateFormatHelper.Com06_DayFmt(DateFormatHelper.Com06_99toDD(CType(PI_Row(m_curJoken.ColNm_KeyRm(i)), String)))
+                        m_keyNm(i) = Com06.Com06_DayFmt(Com06.Com06_99toDD(CType(PI_Row(m_curJoken.ColNm_KeyRm(i)), String)))
                     End If
                 Else
                     m_keyNm(i) = CType(PI_Row(m_curJoken.ColNm_KeyRm(i)), String)

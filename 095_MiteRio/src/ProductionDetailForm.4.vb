@@ -23,7 +23,7 @@ Imports VB = Microsoft.VisualBasic
 
 Partial Public Class ProductionDetailForm
 
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 
 #Region "定数定義 ※※※↓↓↓以下は必要に応じて変更↓↓↓※※※"
 

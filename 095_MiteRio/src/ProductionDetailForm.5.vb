@@ -4,10 +4,10 @@ Imports FarPoint.Win
 Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.Model
 
-Imports MiteRio.ReportSettings
+Imports MiteRio.FK01
 
 Partial Public Class ProductionDetailForm
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 
 #Region "定数宣言"
 
@@ -212,11 +212,11 @@ Partial Public Class ProductionDetailForm
             With MDL_LZ61_Main.m_curJoken
                 '表示
                 'cboKey1
-                ComboBoxHelper.FK04_GetComboSelectIndex(CObj(Me.cboKey1), .Key(1), True，0, 0)
+                FK04.FK04_GetComboSelectIndex(CObj(Me.cboKey1), .Key(1), True，0, 0)
                 'cboKey2
-                ComboBoxHelper.FK04_GetComboSelectIndex(CObj(Me.cboKey2), .Key(2), True，0, 0)
+                FK04.FK04_GetComboSelectIndex(CObj(Me.cboKey2), .Key(2), True，0, 0)
                 'cboKey3
-                ComboBoxHelper.FK04_GetComboSelectIndex(CObj(Me.cboKey3), .Key(3), True，0, 0)
+                FK04.FK04_GetComboSelectIndex(CObj(Me.cboKey3), .Key(3), True，0, 0)
 
                 '進捗状況(未着手)
                 Me.chkPrdState_Mi.Checked = .PrdState_Mi
@@ -231,7 +231,7 @@ Partial Public Class ProductionDetailForm
                 Me.txtKanseihinCd.CdCheck()       '完成品コードチェック(名称を表示)
 
                 '事業所
-                ComboBoxHelper.FK04_GetComboSelectIndex(CObj(Me.cboJigyou), .JigyouCd, True，0, 0)
+                FK04.FK04_GetComboSelectIndex(CObj(Me.cboJigyou), .JigyouCd, True，0, 0)
 
                 '担当コード
                 Me.txtTanCd.Text = .TanCd
@@ -348,13 +348,13 @@ Partial Public Class ProductionDetailForm
                     Me.pnl1.Visible = False
 
                     'ボタン
-                    Me.SyoriBtnChg(BaseReportForm.SyoriBtnIdxCom.F5, BaseReportForm.SyoriBtnState.OutOfUse)
-                    Me.SyoriBtnChg(BaseReportForm.SyoriBtnIdxCom.F6, BaseReportForm.SyoriBtnState.OutOfUse)
-                    Me.SyoriBtnChg(BaseReportForm.SyoriBtnIdxCom.F7, BaseReportForm.SyoriBtnState.OutOfUse)
-                    Me.SyoriBtnChg(BaseReportForm.SyoriBtnIdxCom.F8, BaseReportForm.SyoriBtnState.OutOfUse)
-                    Me.SyoriBtnChg(BaseReportForm.SyoriBtnIdxCom.F9, BaseReportForm.SyoriBtnState.OutOfUse)
-                    Me.SyoriBtnChg(BaseReportForm.SyoriBtnIdxCom.F10, BaseReportForm.SyoriBtnState.OutOfUse)
-                    Me.SyoriBtnChg(BaseReportForm.SyoriBtnIdxCom.F11, BaseReportForm.SyoriBtnState.OutOfUse)
+                    Me.SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F5, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    Me.SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F6, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    Me.SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F7, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    Me.SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F8, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    Me.SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F9, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    Me.SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F10, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    Me.SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F11, FRM_COM01_001.SyoriBtnState.OutOfUse)
 
                 ' Only F9 is usable before anything has been displayed.
                 Case MyMode.Init
@@ -363,13 +363,13 @@ Partial Public Class ProductionDetailForm
                     Me.pnl1.Visible = True
 
                     'ボタン
-                    Me.SyoriBtnChg(BaseReportForm.SyoriBtnIdxCom.F5, BaseReportForm.SyoriBtnState.OutOfUse)
-                    Me.SyoriBtnChg(BaseReportForm.SyoriBtnIdxCom.F6, BaseReportForm.SyoriBtnState.OutOfUse)
-                    Me.SyoriBtnChg(BaseReportForm.SyoriBtnIdxCom.F7, BaseReportForm.SyoriBtnState.OutOfUse)
-                    Me.SyoriBtnChg(BaseReportForm.SyoriBtnIdxCom.F8, BaseReportForm.SyoriBtnState.OutOfUse)
-                    Me.SyoriBtnChg(BaseReportForm.SyoriBtnIdxCom.F9, BaseReportForm.SyoriBtnState.CanUse)
-                    Me.SyoriBtnChg(BaseReportForm.SyoriBtnIdxCom.F10, BaseReportForm.SyoriBtnState.OutOfUse)
-                    Me.SyoriBtnChg(BaseReportForm.SyoriBtnIdxCom.F11, BaseReportForm.SyoriBtnState.OutOfUse)
+                    Me.SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F5, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    Me.SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F6, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    Me.SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F7, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    Me.SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F8, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    Me.SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F9, FRM_COM01_001.SyoriBtnState.CanUse)
+                    Me.SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F10, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    Me.SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F11, FRM_COM01_001.SyoriBtnState.OutOfUse)
 
                     '先頭へフォーカス
                     Me.ActiveControl = Me.cboJoken
@@ -378,13 +378,13 @@ Partial Public Class ProductionDetailForm
                 Case MyMode.Hyoji
 
                     'ボタン
-                    Me.SyoriBtnChg(BaseReportForm.SyoriBtnIdxCom.F5, BaseReportForm.SyoriBtnState.OutOfUse)
-                    Me.SyoriBtnChg(BaseReportForm.SyoriBtnIdxCom.F6, BaseReportForm.SyoriBtnState.OutOfUse)
-                    Me.SyoriBtnChg(BaseReportForm.SyoriBtnIdxCom.F7, BaseReportForm.SyoriBtnState.OutOfUse)
-                    Me.SyoriBtnChg(BaseReportForm.SyoriBtnIdxCom.F8, BaseReportForm.SyoriBtnState.CanUse)
-                    Me.SyoriBtnChg(BaseReportForm.SyoriBtnIdxCom.F9, BaseReportForm.SyoriBtnState.CanUse)
-                    Me.SyoriBtnChg(BaseReportForm.SyoriBtnIdxCom.F10, BaseReportForm.SyoriBtnState.CanUse)
-                    Me.SyoriBtnChg(BaseReportForm.SyoriBtnIdxCom.F11, BaseReportForm.SyoriBtnState.CanUse)
+                    Me.SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F5, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    Me.SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F6, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    Me.SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F7, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    Me.SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F8, FRM_COM01_001.SyoriBtnState.CanUse)
+                    Me.SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F9, FRM_COM01_001.SyoriBtnState.CanUse)
+                    Me.SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F10, FRM_COM01_001.SyoriBtnState.CanUse)
+                    Me.SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F11, FRM_COM01_001.SyoriBtnState.CanUse)
 
                     'スプレッド表示
                     Me.spdMain.Visible = True
@@ -429,10 +429,10 @@ Partial Public Class ProductionDetailForm
                     _detailSheet.Cells(ii, 1, ii + MDL_LZ61_Main.m_curJoken.LineCount - 1, _detailSheet.ColumnCount - 1).BackColor = Color.White
                 ElseIf _detailSheet.Cells(ii - 1, 0).Text = "" Then
                     _detailSheet.Cells(ii, 1, ii + MDL_LZ61_Main.m_curJoken.LineCount - 1, _detailSheet.ColumnCount - 1).BackColor = Color.White
-                ElseIf _detailSheet.Cells(ii - 1, 1).BackColor = ReportSettings.gcolorLightBlue Then
+                ElseIf _detailSheet.Cells(ii - 1, 1).BackColor = FK01.gcolorLightBlue Then
                     _detailSheet.Cells(ii, 1, ii + MDL_LZ61_Main.m_curJoken.LineCount - 1, _detailSheet.ColumnCount - 1).BackColor = Color.White
                 Else
-                    _detailSheet.Cells(ii, 1, ii + MDL_LZ61_Main.m_curJoken.LineCount - 1, _detailSheet.ColumnCount - 1).BackColor = ReportSettings.gcolorLightBlue
+                    _detailSheet.Cells(ii, 1, ii + MDL_LZ61_Main.m_curJoken.LineCount - 1, _detailSheet.ColumnCount - 1).BackColor = FK01.gcolorLightBlue
                 End If
             End If
         Next
@@ -470,16 +470,16 @@ Partial Public Class ProductionDetailForm
             Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
 
             'バッチファイルに渡す引数を組み立てる
-            strCmd = ReportSettings.gstrKaiCd _
-                   & " " & ReportSettings.gstrInpMan _
-                   & " " & ReportSettings.gstrTanmatu _
-                   & " " & ReportSettings.gstrTanmatuName _
+            strCmd = FK01.gstrKaiCd _
+                   & " " & FK01.gstrInpMan _
+                   & " " & FK01.gstrTanmatu _
+                   & " " & FK01.gstrTanmatuName _
                    & " " & "0" _
                    & " " & "即時修正" _
                    & " " & strKanriNo
 
             ' プログラム起動許可判定
-            ii = ReportSettings.FK01_FncCheckHyojiPG(C_URIINP_PGID, hwd, strMsg)
+            ii = FK01.FK01_FncCheckHyojiPG(C_URIINP_PGID, hwd, strMsg)
             ' A negative result exits here. Any text the call placed in strMsg is shown by
             ' Finally.
             If ii < 0 Then
@@ -496,7 +496,7 @@ Partial Public Class ProductionDetailForm
             Dim strErrMsg As String = ""
 
             'プログラム起動登録
-            ii = ReportSettings.FK01_FncEntry_PGID(C_URIINP_PGID, strFileName, strErrMsg, strMsg, False)
+            ii = FK01.FK01_FncEntry_PGID(C_URIINP_PGID, strFileName, strErrMsg, strMsg, False)
             ' A positive result means another terminal holds the program. A negative result keeps
             ' the message the call wrote into strMsg.
             If ii <> 0 Then
@@ -597,11 +597,11 @@ Partial Public Class ProductionDetailForm
             strSQL = strSQL & "   HWND <> 0 AND "
             ' Single quotes are doubled so the values stay inside their SQL string literals.
             strSQL = strSQL & "   PG_ID = '" & Replace(PI_PgId, "'", "''") & "' AND "
-            strSQL = strSQL & "   TANID = '" & Replace(ReportSettings.gstrTanmatu, "'", "''") & "' AND "
-            strSQL = strSQL & "   KAISYA_CD = '" & Replace(ReportSettings.gstrKaiCd, "'", "''") & "' "
+            strSQL = strSQL & "   TANID = '" & Replace(FK01.gstrTanmatu, "'", "''") & "' AND "
+            strSQL = strSQL & "   KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
             ds = New DataSet
-            er = ReportSettings.gcnnMain.ExecuteAdapter(strSQL, ds, "")
+            er = FK01.gcnnMain.ExecuteAdapter(strSQL, ds, "")
             ' A negative result from ExecuteAdapter is a read failure, and -255 is returned.
             If er < 0 Then
                 PO_ErrMsg = "起動PGテーブルの読み込みに失敗しました。"

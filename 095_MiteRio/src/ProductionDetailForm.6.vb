@@ -6,7 +6,7 @@ Imports FarPoint.Win.Spread.CellType
 Imports GrapeCity.Win.Editors
 
 Partial Public Class ProductionDetailForm
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 
 #Region "共通ファンクション"
     Protected Overrides Sub SubF9Syori()
@@ -14,7 +14,7 @@ Partial Public Class ProductionDetailForm
         Dim iRtn As Integer
 
         Dim ds As DataSet = Nothing
-        Dim frmExpCond As ExportConditionForm = Nothing
+        Dim frmExpCond As FRM_FK12_001 = Nothing
 
         Try
             '必須入力チェック
@@ -24,7 +24,7 @@ Partial Public Class ProductionDetailForm
             SubSetExportCol_Edit()
             SubSetExportCol_Pivt()
 
-            frmExpCond = New ExportConditionForm("LZ61", "生産明細表")
+            frmExpCond = New FRM_FK12_001("LZ61", "生産明細表")
 
             'ファイル出力条件入力フォームを表示
             SyoriBtnChg(SyoriBtnIdxCom.F9, SyoriBtnState.InUse)
@@ -34,8 +34,8 @@ Partial Public Class ProductionDetailForm
             SyoriBtnChg(SyoriBtnIdxCom.F9, SyoriBtnState.CanUse)
 
             '処理開始
-            Dim frmBar As ProgressDialog  'プログレスバーフォーム
-            frmBar = New ProgressDialog(Me, True, New String() {"データ取得中", "データ出力中"})
+            Dim frmBar As FRM_COM09_001  'プログレスバーフォーム
+            frmBar = New FRM_COM09_001(Me, True, New String() {"データ取得中", "データ出力中"})
             ' m_frmSyori holds the progress form so that Finally can close it on any exit.
             m_frmSyori = frmBar
             frmBar.SetBarValue(1, 0, 0)
@@ -103,7 +103,7 @@ Partial Public Class ProductionDetailForm
             Dim strOptions() As String = {strFmtFile, strDataFile}
             ' The macro is given the two temp file paths, so both files must be written before
             ' this call.
-            iRtn = COM08_RunMacro(gstrXlsDirNm, "\SeldaFen_ListFmtMeisai.xlsm", "gSubMeisai_Exoprt", ExportColumns.gstrFK12_ExportFileNm, strMsg, strOptions)
+            iRtn = COM08_RunMacro(gstrXlsDirNm, "\FkHb_ListFmtMeisai.xlsm", "gSubMeisai_Exoprt", FK12.gstrFK12_ExportFileNm, strMsg, strOptions)
 
         Catch ex As Exception
             ' GetFrame(0) is this method's own frame, so the message names this class and method,
@@ -222,7 +222,7 @@ Partial Public Class ProductionDetailForm
 
             ' The header text is built from m_curJoken, so it reflects the conditions of the last
             ' F9 run, not the current screen.
-            ReportMacroHelper.SetExceDirectOut(Me, m_curJoken.JokenNm, spdMain, m_prtJoken, strMsg)
+            Com08.SetExceDirectOut(Me, m_curJoken.JokenNm, spdMain, m_prtJoken, strMsg)
 
         Catch ex As Exception
             Dim stack As StackFrame = New StackTrace().GetFrame(0)
@@ -278,8 +278,8 @@ Partial Public Class ProductionDetailForm
                 m_prtJoken.Append(m_curJoken.Key(3) & "順 ")
             End If
 
-            Dim frmBar As ProgressDialog  'プログレスバーフォーム
-            frmBar = New ProgressDialog(Me, True, New String() {"データ出力中"})
+            Dim frmBar As FRM_COM09_001  'プログレスバーフォーム
+            frmBar = New FRM_COM09_001(Me, True, New String() {"データ出力中"})
             m_frmSyori = frmBar
             frmBar.SetBarValue(1, 0, 0)
 

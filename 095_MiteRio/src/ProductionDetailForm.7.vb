@@ -6,7 +6,7 @@ Imports MiteRio.CellDefinitions
 
 
 Partial Public Class ProductionDetailForm
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 
     '----------------------------------------------------------------------
     '   明細を出力（余白，ヘッダー行，データ１～ｎ行）
@@ -73,7 +73,7 @@ Partial Public Class ProductionDetailForm
                             Case enmOutFormat.day
                                 ' CStr on a DBNull field throws, so date, year-month and text
                                 ' fields must not be null.
-                                .Cell("**項目", X, Y).Value = DateFormatHelper.Com06_DayFmt(DateFormatHelper.Com06_99toDD(CStr(PI_row(r.fieldNm))))
+                                .Cell("**項目", X, Y).Value = Com06.Com06_DayFmt(Com06.Com06_99toDD(CStr(PI_row(r.fieldNm))))
                             Case enmOutFormat.ym
                                 ' The value must hold at least six characters, four for the year
                                 ' and two for the month. Anything shorter throws and is reported

@@ -1,5 +1,5 @@
 Partial Public Class ProductionDetailForm
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 
     '-----------------------------------------------------------------------
     ' 生産明細表
@@ -40,15 +40,15 @@ Partial Public Class ProductionDetailForm
                 ' The progress bar maximum is the row count, and CountUp advances it once per row.
                 m_frmSyori.SetBarValue(dt.Rows.Count, 0, 0)   'バーの設定
 
-                .FileName = ReportSettings.gstrXlsDirNm & "\" & m_ExcelTemplateNm    'テンプレートのフルパス名得る
+                .FileName = FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm    'テンプレートのフルパス名得る
                 .Report.Start(AdvanceSoftware.VBReport.ReportMode.Normal, "生産明細表")  'レポート開始宣言
                 .Report.File()                                          'ファイル宣言
                 .Page.Start(m_curJoken.DesignSheetNm, "1")              'ページ開始
                 .Page.Repeat(1, m_curJoken.PageRowCount)                '改ページ設定
                 m_xlsOutRowCount = 0                                    'データ出力行カウンタクリア
 
-                .Cell("**会社コード").Value = ReportSettings.gstrKaiCd
-                .Cell("**会社略名").Value = ReportSettings.gstrKaiRyk
+                .Cell("**会社コード").Value = FK01.gstrKaiCd
+                .Cell("**会社略名").Value = FK01.gstrKaiRyk
                 .Cell("**帳票タイトル").Value = m_curJoken.JokenNm      'タイトル
                 .Cell("**条件").Value = m_prtJoken.ToString()
 
@@ -185,8 +185,8 @@ Partial Public Class ProductionDetailForm
                 ' page start.
                 .Page.Repeat(1, m_curJoken.PageRowCount)
 
-                .Cell("**会社コード").Value = ReportSettings.gstrKaiCd
-                .Cell("**会社略名").Value = ReportSettings.gstrKaiRyk
+                .Cell("**会社コード").Value = FK01.gstrKaiCd
+                .Cell("**会社略名").Value = FK01.gstrKaiRyk
                 .Cell("**帳票タイトル").Value = m_curJoken.JokenNm      'タイトル
                 .Cell("**条件").Value = m_prtJoken.ToString()
 
@@ -258,10 +258,10 @@ Partial Public Class ProductionDetailForm
 
                 ' The format is set before the value so the number is shown with the configured
                 ' decimals.
-                .Cell("**員数", 0, lngRow).Attr.Format = ReportSettings.gstrFmtSurSyosuDisp
+                .Cell("**員数", 0, lngRow).Attr.Format = FK01.gstrFmtSurSyosuDisp
                 .Cell("**員数", 0, lngRow).Value = PI_row("INSU")
 
-                .Cell("**重量", 0, lngRow).Attr.Format = ReportSettings.gstrFmtJurSyosuDisp
+                .Cell("**重量", 0, lngRow).Attr.Format = FK01.gstrFmtJurSyosuDisp
                 .Cell("**重量", 0, lngRow).Value = PI_row("JUR")
 
                 .Cell("**金額", 0, lngRow).Attr.Format = "#,##0"
@@ -298,7 +298,7 @@ Partial Public Class ProductionDetailForm
 #Region "イベント定義"
 
     Private Sub XlsxReport1_Error(ByVal sender As Object, ByVal e As AdvanceSoftware.VBReport.ReportErrorEventArgs) Handles XlsxReport1.Error
-        ReportCommon.Com02_JudgeVBReportError(XlsxReport1, e)
+        Com02.Com02_JudgeVBReportError(XlsxReport1, e)
     End Sub
 
 #End Region

@@ -1,8 +1,8 @@
-Imports AppGlobals
-Imports ExportColumns
+Imports FK01
+Imports FK12
 
 Partial Public Class ProductionDetailForm
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' Builds the export column list for the production slip: header and finished-product columns
@@ -15,7 +15,7 @@ Partial Public Class ProductionDetailForm
         ' A fresh list replaces whatever an earlier call built, so running this routine again does
         ' not double the entries. Columns then sit in the list in the order of the Add calls
         ' below.
-        gusrFK12_ColEdit = New List(Of ExportColumns.gtypExpCol)
+        gusrFK12_ColEdit = New List(Of FK12.gtypExpCol)
 
         ' One variable is reused for every column. Each block begins with New so that a FormatStr
         ' or SyosuKeta set for an earlier numeric column does not carry over into the next one.
@@ -124,7 +124,7 @@ Partial Public Class ProductionDetailForm
         ' Dimension 3 is exported for every setting except NO_USE. The same test guards the
         ' component, material and output sections, so with NO_USE the list holds four fewer
         ' columns.
-        If gunyUSE_SUNPOU_3 <> genmUseSunpou3.NO_USE Then
+        If gunyUSE_SUNPOU_3 <> FKDef.genmKyokaKbn.Nasi Then
             usrExpCol = New gtypExpCol
             usrExpCol.JpnColNm = "完成品寸法３"
             usrExpCol.SqlColNm = "H.SUNPOU_3 AS HD_SUNPOU_3 "
@@ -224,10 +224,10 @@ Partial Public Class ProductionDetailForm
 
         usrExpCol = New gtypExpCol
         usrExpCol.JpnColNm = "生産状況"
-        ' The & operator turns each enmPrdState value into its number inside the SQL text, so the
+        ' The & operator turns each genmPrdState value into its number inside the SQL text, so the
         ' CASE compares PRD_STATE with those numbers and follows any change to the enum values.
         ' Any other state, including NULL, yields an empty string.
-        usrExpCol.SqlColNm = "CASE H.PRD_STATE WHEN " & enmPrdState.Mikanryou & " THEN '未着手' WHEN " & enmPrdState.NowProduce & " THEN '生産中' WHEN " & enmPrdState.Kanryou & " THEN '完了' ELSE '' END AS PRD_STATE_NM "
+        usrExpCol.SqlColNm = "CASE H.PRD_STATE WHEN " & FKDef.genmPrdState.Mi & " THEN '未着手' WHEN " & FKDef.genmPrdState.Start & " THEN '生産中' WHEN " & FKDef.genmPrdState.Finish & " THEN '完了' ELSE '' END AS PRD_STATE_NM "
         usrExpCol.SaveColNm = "PRD_STATE_NM"
         usrExpCol.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(usrExpCol)
@@ -530,7 +530,7 @@ Partial Public Class ProductionDetailForm
         usrExpCol.SyosuKeta = 2
         gusrFK12_ColEdit.Add(usrExpCol)
 
-        If gunyUSE_SUNPOU_3 <> genmUseSunpou3.NO_USE Then
+        If gunyUSE_SUNPOU_3 <> FKDef.genmKyokaKbn.Nasi Then
             usrExpCol = New gtypExpCol
             usrExpCol.JpnColNm = "構_寸法３"
             usrExpCol.SqlColNm = "B.K_SUNPOU_3 "
@@ -635,7 +635,7 @@ Partial Public Class ProductionDetailForm
         gusrFK12_ColEdit.Add(usrExpCol)
 
 
-        If gunyUSE_SUNPOU_3 <> genmUseSunpou3.NO_USE Then
+        If gunyUSE_SUNPOU_3 <> FKDef.genmKyokaKbn.Nasi Then
             usrExpCol = New gtypExpCol
             usrExpCol.JpnColNm = "材_寸法３"
             usrExpCol.SqlColNm = "B.Z_SUNPOU_3 "
@@ -739,7 +739,7 @@ Partial Public Class ProductionDetailForm
         usrExpCol.SyosuKeta = 2
         gusrFK12_ColEdit.Add(usrExpCol)
 
-        If gunyUSE_SUNPOU_3 <> genmUseSunpou3.NO_USE Then
+        If gunyUSE_SUNPOU_3 <> FKDef.genmKyokaKbn.Nasi Then
             usrExpCol = New gtypExpCol
             usrExpCol.JpnColNm = "入_寸法３"
             usrExpCol.SqlColNm = "B.N_SUNPOU_3 "

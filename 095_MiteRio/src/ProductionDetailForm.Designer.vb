@@ -1,5 +1,5 @@
 Partial Class ProductionDetailForm
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 
     'メモ: 以下のプロシージャは Windows フォーム デザイナで必要です。
     'Windows フォーム デザイナを使用して変更できます。  
@@ -227,7 +227,7 @@ Partial Class ProductionDetailForm
         Me.txtTanCd.orgNeedKeyDownSansyo = True
         Me.txtTanCd.orgNeedValidCheck = True
         Me.txtTanCd.orgNeedZaikoYou = False
-        Me.txtTanCd.orgSiyoFlg = FK02.UsageFlag.SiyoAll
+        Me.txtTanCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTanCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Tanto
         Me.txtTanCd.Size = New System.Drawing.Size(55, 19)
         Me.txtTanCd.TabIndex = 5
@@ -502,7 +502,7 @@ Partial Class ProductionDetailForm
         Me.txtKanseihinCd.orgNeedKeyDownSansyo = True
         Me.txtKanseihinCd.orgNeedValidCheck = True
         Me.txtKanseihinCd.orgNeedZaikoYou = False
-        Me.txtKanseihinCd.orgSiyoFlg = FK02.UsageFlag.SiyoAll
+        Me.txtKanseihinCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtKanseihinCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Hin
         Me.txtKanseihinCd.Size = New System.Drawing.Size(169, 19)
         Me.txtKanseihinCd.TabIndex = 3

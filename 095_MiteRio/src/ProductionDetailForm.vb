@@ -10,7 +10,7 @@ Imports GrapeCity.Win.Editors
 ''' </summary>
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class ProductionDetailForm
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 
     'Windows フォーム デザイナーで必要です。
     Private components As System.ComponentModel.IContainer
@@ -91,7 +91,7 @@ Partial Public Class ProductionDetailForm
     ''' <summary>
     ''' This executable name and C_URIINP_PGID are kept as a pair.
     ''' </summary>
-    Private Const C_URIINP_EXENAME As String = "SeldaFen_D61.exe"
+    Private Const C_URIINP_EXENAME As String = "FkHb_D61.exe"
 
     ''' <summary>
     ''' Both file names begin with a backslash, so the folder path they are appended to must not end

@@ -1218,7 +1218,7 @@ Partial Class CostSummaryForm
         Me.txtKakouSyuCd.orgNeedKeyDownSansyo = True
         Me.txtKakouSyuCd.orgNeedValidCheck = True
         Me.txtKakouSyuCd.orgNeedZaikoYou = False
-        Me.txtKakouSyuCd.orgSiyoFlg = FK02.UsageClass.SiyoAll
+        Me.txtKakouSyuCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtKakouSyuCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Kakousyu
         Me.txtKakouSyuCd.Size = New System.Drawing.Size(55, 19)
         Me.txtKakouSyuCd.TabIndex = 3
@@ -1440,7 +1440,7 @@ Partial Class CostSummaryForm
         Me.txtInpman.orgNeedKeyDownSansyo = True
         Me.txtInpman.orgNeedValidCheck = True
         Me.txtInpman.orgNeedZaikoYou = False
-        Me.txtInpman.orgSiyoFlg = FK02.UsageClass.SiyoOn
+        Me.txtInpman.orgSiyoFlg = FK02.FK02Siyokbn.SiyoOn
         Me.txtInpman.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Tanto
         Me.txtInpman.Size = New System.Drawing.Size(55, 19)
         Me.txtInpman.TabIndex = 18
@@ -1601,7 +1601,7 @@ Partial Class CostSummaryForm
         Me.txtSirskCd.orgNeedKeyDownSansyo = True
         Me.txtSirskCd.orgNeedValidCheck = True
         Me.txtSirskCd.orgNeedZaikoYou = False
-        Me.txtSirskCd.orgSiyoFlg = FK02.UsageClass.SiyoAll
+        Me.txtSirskCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtSirskCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Sirsk
         Me.txtSirskCd.Size = New System.Drawing.Size(126, 19)
         Me.txtSirskCd.TabIndex = 16
@@ -1650,7 +1650,7 @@ Partial Class CostSummaryForm
         Me.txtNounyuCd.orgNeedKeyDownSansyo = True
         Me.txtNounyuCd.orgNeedValidCheck = True
         Me.txtNounyuCd.orgNeedZaikoYou = False
-        Me.txtNounyuCd.orgSiyoFlg = FK02.UsageClass.SiyoAll
+        Me.txtNounyuCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtNounyuCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Nounyu
         Me.txtNounyuCd.Size = New System.Drawing.Size(126, 19)
         Me.txtNounyuCd.TabIndex = 17
@@ -1690,7 +1690,7 @@ Partial Class CostSummaryForm
         Me.txtBukaCd.orgNeedKeyDownSansyo = True
         Me.txtBukaCd.orgNeedValidCheck = True
         Me.txtBukaCd.orgNeedZaikoYou = False
-        Me.txtBukaCd.orgSiyoFlg = FK02.UsageClass.SiyoAll
+        Me.txtBukaCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtBukaCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Buka
         Me.txtBukaCd.Size = New System.Drawing.Size(55, 19)
         Me.txtBukaCd.TabIndex = 11
@@ -1721,7 +1721,7 @@ Partial Class CostSummaryForm
         Me.txtTanCd.orgNeedKeyDownSansyo = True
         Me.txtTanCd.orgNeedValidCheck = True
         Me.txtTanCd.orgNeedZaikoYou = False
-        Me.txtTanCd.orgSiyoFlg = FK02.UsageClass.SiyoAll
+        Me.txtTanCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTanCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Tanto
         Me.txtTanCd.Size = New System.Drawing.Size(55, 19)
         Me.txtTanCd.TabIndex = 9
@@ -1936,7 +1936,7 @@ Partial Class CostSummaryForm
         Me.txtHinCdFr.orgNeedKeyDownSansyo = True
         Me.txtHinCdFr.orgNeedValidCheck = True
         Me.txtHinCdFr.orgNeedZaikoYou = False
-        Me.txtHinCdFr.orgSiyoFlg = FK02.UsageClass.SiyoAll
+        Me.txtHinCdFr.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinCdFr.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Hin
         Me.txtHinCdFr.Size = New System.Drawing.Size(168, 19)
         Me.txtHinCdFr.TabIndex = 0
@@ -2018,7 +2018,7 @@ Partial Class CostSummaryForm
         Me.txtSoukoCd.orgNeedKeyDownSansyo = True
         Me.txtSoukoCd.orgNeedValidCheck = True
         Me.txtSoukoCd.orgNeedZaikoYou = False
-        Me.txtSoukoCd.orgSiyoFlg = FK02.UsageClass.SiyoAll
+        Me.txtSoukoCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtSoukoCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Souko
         Me.txtSoukoCd.Size = New System.Drawing.Size(55, 19)
         Me.txtSoukoCd.TabIndex = 1
@@ -2428,7 +2428,7 @@ Partial Class CostSummaryForm
         Me.txtKeijouCd.orgNeedKeyDownSansyo = True
         Me.txtKeijouCd.orgNeedValidCheck = True
         Me.txtKeijouCd.orgNeedZaikoYou = False
-        Me.txtKeijouCd.orgSiyoFlg = FK02.UsageClass.SiyoAll
+        Me.txtKeijouCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtKeijouCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Keijou
         Me.txtKeijouCd.Size = New System.Drawing.Size(55, 19)
         Me.txtKeijouCd.TabIndex = 69
@@ -2459,7 +2459,7 @@ Partial Class CostSummaryForm
         Me.txtKousyuCd.orgNeedKeyDownSansyo = True
         Me.txtKousyuCd.orgNeedValidCheck = True
         Me.txtKousyuCd.orgNeedZaikoYou = False
-        Me.txtKousyuCd.orgSiyoFlg = FK02.UsageClass.SiyoAll
+        Me.txtKousyuCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtKousyuCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Kousyu
         Me.txtKousyuCd.Size = New System.Drawing.Size(55, 19)
         Me.txtKousyuCd.TabIndex = 68
@@ -2548,7 +2548,7 @@ Partial Class CostSummaryForm
         Me.txtHinBnrCd6.orgNeedKeyDownSansyo = True
         Me.txtHinBnrCd6.orgNeedValidCheck = True
         Me.txtHinBnrCd6.orgNeedZaikoYou = False
-        Me.txtHinBnrCd6.orgSiyoFlg = FK02.UsageClass.SiyoAll
+        Me.txtHinBnrCd6.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinBnrCd6.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr6
         Me.txtHinBnrCd6.Size = New System.Drawing.Size(55, 19)
         Me.txtHinBnrCd6.TabIndex = 57
@@ -2588,7 +2588,7 @@ Partial Class CostSummaryForm
         Me.txtHinBnrCd5.orgNeedKeyDownSansyo = True
         Me.txtHinBnrCd5.orgNeedValidCheck = True
         Me.txtHinBnrCd5.orgNeedZaikoYou = False
-        Me.txtHinBnrCd5.orgSiyoFlg = FK02.UsageClass.SiyoAll
+        Me.txtHinBnrCd5.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinBnrCd5.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr5
         Me.txtHinBnrCd5.Size = New System.Drawing.Size(55, 19)
         Me.txtHinBnrCd5.TabIndex = 56
@@ -2628,7 +2628,7 @@ Partial Class CostSummaryForm
         Me.txtHinBnrCd4.orgNeedKeyDownSansyo = True
         Me.txtHinBnrCd4.orgNeedValidCheck = True
         Me.txtHinBnrCd4.orgNeedZaikoYou = False
-        Me.txtHinBnrCd4.orgSiyoFlg = FK02.UsageClass.SiyoAll
+        Me.txtHinBnrCd4.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinBnrCd4.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr4
         Me.txtHinBnrCd4.Size = New System.Drawing.Size(55, 19)
         Me.txtHinBnrCd4.TabIndex = 55
@@ -2698,7 +2698,7 @@ Partial Class CostSummaryForm
         Me.txtHinBnrCd3.orgNeedKeyDownSansyo = True
         Me.txtHinBnrCd3.orgNeedValidCheck = True
         Me.txtHinBnrCd3.orgNeedZaikoYou = False
-        Me.txtHinBnrCd3.orgSiyoFlg = FK02.UsageClass.SiyoAll
+        Me.txtHinBnrCd3.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinBnrCd3.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr3
         Me.txtHinBnrCd3.Size = New System.Drawing.Size(55, 19)
         Me.txtHinBnrCd3.TabIndex = 48
@@ -2738,7 +2738,7 @@ Partial Class CostSummaryForm
         Me.txtHinBnrCd2.orgNeedKeyDownSansyo = True
         Me.txtHinBnrCd2.orgNeedValidCheck = True
         Me.txtHinBnrCd2.orgNeedZaikoYou = False
-        Me.txtHinBnrCd2.orgSiyoFlg = FK02.UsageClass.SiyoAll
+        Me.txtHinBnrCd2.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinBnrCd2.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr2
         Me.txtHinBnrCd2.Size = New System.Drawing.Size(55, 19)
         Me.txtHinBnrCd2.TabIndex = 47
@@ -2778,7 +2778,7 @@ Partial Class CostSummaryForm
         Me.txtHinBnrCd1.orgNeedKeyDownSansyo = True
         Me.txtHinBnrCd1.orgNeedValidCheck = True
         Me.txtHinBnrCd1.orgNeedZaikoYou = False
-        Me.txtHinBnrCd1.orgSiyoFlg = FK02.UsageClass.SiyoAll
+        Me.txtHinBnrCd1.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinBnrCd1.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr1
         Me.txtHinBnrCd1.Size = New System.Drawing.Size(55, 19)
         Me.txtHinBnrCd1.TabIndex = 46

@@ -32,12 +32,12 @@ Partial Public Class CostSummaryForm
             With m_curJoken
 
                 '並び順をセット
-                ComboBuilder.FK04_GetComboSelectIndex(cboKey1, .Key(1), True, 0, 0)
+                FK04.FK04_GetComboSelectIndex(cboKey1, .Key(1), True, 0, 0)
                 ' Sort keys 2 and 3 are matched by text, the same as key 1. ErrCheck treats index
                 ' 0 of these two combos as "not specified" and expects a key's index in them to be
                 ' one higher than its index in cboKey1.
-                ComboBuilder.FK04_GetComboSelectIndex(cboKey2, .Key(2), True, 0, 0)
-                ComboBuilder.FK04_GetComboSelectIndex(cboKey3, .Key(3), True, 0, 0)
+                FK04.FK04_GetComboSelectIndex(cboKey2, .Key(2), True, 0, 0)
+                FK04.FK04_GetComboSelectIndex(cboKey3, .Key(3), True, 0, 0)
 
                 '　小計のON/OFF
                 chkGokeiOn1.Checked = .GokeiOn(1)
@@ -107,7 +107,7 @@ Partial Public Class CostSummaryForm
                 txtDenNoTo.Text = .DenNoTo
 
                 '「事業」
-                ComboBuilder.FK04_GetComboSelectIndex(BusinessCombo, .JigyouCd, True, 0, 0)
+                FK04.FK04_GetComboSelectIndex(BusinessCombo, .JigyouCd, True, 0, 0)
                 '「部課コード」「担当コード」「加工種コード」
                 txtBukaCd.Text = .BukaCd
                 ' Each code is written to Text before CdCheck runs, so the check sees the saved
@@ -259,7 +259,7 @@ Partial Public Class CostSummaryForm
                         pnlMeisaiScrap.Visible = False
                         pnlSonotaScrap.Visible = False
 
-                        chkKaiPage.BackColor = ControlHelper.lockedBackColor
+                        chkKaiPage.BackColor = CtlDef.lockedBackColor
                         chkKaiPage.Enabled = False
                         chkKaiPage.Checked = False
 
@@ -275,7 +275,7 @@ Partial Public Class CostSummaryForm
                         pnlMeisaiScrap.Visible = True
                         pnlSonotaScrap.Visible = True
 
-                        chkKaiPage.BackColor = ControlHelper.lockedBackColor
+                        chkKaiPage.BackColor = CtlDef.lockedBackColor
                         chkKaiPage.Enabled = False
                         chkKaiPage.Checked = False
 

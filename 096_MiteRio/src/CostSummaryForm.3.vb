@@ -319,7 +319,7 @@ Partial Public Class CostSummaryForm
 
             If ct.ReadOnly = True Then Exit Try
 
-            Dim l_Jyuno As New List(Of FK03Jyu.gtypFK03Jyu)
+            Dim l_Jyuno As New List(Of OrderLookup.OrderRecord)
 
             Select Case e.KeyCode
                 Case Keys.Space, Keys.F4
@@ -327,7 +327,7 @@ Partial Public Class CostSummaryForm
 
                     e.Handled = True
 
-                    Dim r As Integer = FK03Jyu.ShowSansyo(Me, l_Jyuno, FK03Jyu.genmFK03InitialCond_SyukkaFl.Any, False, False, FK03Jyu.genmFK03JyuInitialCond_LogData.OutOfUse, False)
+                    Dim r As Integer = OrderLookup.ShowSansyo(Me, l_Jyuno, OrderLookup.genmFK03InitialCond_SyukkaFl.Any, False, False, OrderLookup.genmFK03JyuInitialCond_LogData.OutOfUse, False)
                     If r = 0 Then
                         '受注番号のコントロールに値をセット
                         ct.Text = l_Jyuno(0).JYU_NO
@@ -646,7 +646,7 @@ Partial Public Class CostSummaryForm
         Try
             ' Writing Nothing under "加工明細表_<condition name>_幅" clears the stored column widths for
             ' the current condition only.
-            IniFileHelper.Com05_IniSet(gstrMyPgIniFullPath, _
+            Com05.Com05_IniSet(gstrMyPgIniFullPath, _
                                "加工明細表_" & m_curJoken.JokenNm & "_幅", _
                                Nothing, "")
         Catch ex As Exception
@@ -701,14 +701,14 @@ Partial Public Class CostSummaryForm
     Private Sub cboJoken_DropDownOpening(ByVal sender As Object, ByVal e As GrapeCity.Win.Editors.DropDownOpeningEventArgs) Handles cboJoken.DropDownOpening
 
         Dim strMsg As String = ""
-        Dim f As JokenSelectForm = Nothing
+        Dim f As FRM_FK12_002 = Nothing
         Try
 
             ' The built-in list is replaced by the condition selection dialog.
             e.Cancel = True
 
             '条件選択画面表示
-            f = New JokenSelectForm(cboJoken.Text, m_defaultJoken)
+            f = New FRM_FK12_002(cboJoken.Text, m_defaultJoken)
             If f.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
                 JokenSelectChanged(f.m_SelectedNm)
             End If

@@ -22,7 +22,7 @@ Partial Public Class CostSummaryForm
 
             ' These names are the same controls whose Return key is handled in the KeyDown handler
             ' below.
-            ControlHelper.SetShortcuts(Me, GcShortcut1,
+            CtlDef.SetShortcuts(Me, GcShortcut1,
                                                  {"cboJoken",
                                                   "chkSouGokeiOn",
                                                   "spdOutputItem",
@@ -234,7 +234,7 @@ Partial Public Class CostSummaryForm
     Private Sub FRM_LZ65_002_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
 
         '▽▽　明細表のように明細項目を持つもの（検索系）の場合 ▽▽'
-        If ControlHelper.GetCustomControlIsDroppedDown(Me.ActiveControl) = False AndAlso Me.Enabled Then
+        If CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) = False AndAlso Me.Enabled Then
             Select Case e.KeyCode
                 Case Keys.Escape
                     e.Handled = True

@@ -103,16 +103,16 @@ Module MDL_LZ65_Main
 
 
                 '初期処理実行
-                AppContext.gstrPgID = C_PG_ID
+                FK01.gstrPgID = C_PG_ID
 
                 ' A non-zero result ends start-up; Finally still shows strMSG if initialisation
                 ' filled it and releases the mutex.
-                If (AppContext.FK01_Initialize(True, strMSG) <> 0) Then
+                If (FK01.FK01_Initialize(True, strMSG) <> 0) Then
                     Exit Sub
                 End If
 
                 ' The start is logged only after initialisation succeeds.
-                AppContext.FK01_WriteOpeLog("起動", "")
+                FK01.FK01_WriteOpeLog("起動", "")
 
 
                 'メニュー画面（PC版）起動
@@ -128,7 +128,7 @@ Module MDL_LZ65_Main
                 End Using
 
                 '終了処理
-                AppContext.FK01_Finalize()
+                FK01.FK01_Finalize()
 
 
             End If
@@ -203,7 +203,7 @@ Module MDL_LZ65_Main
             BIKOU_3 = PI_Bikou3
         End Sub
 
-        Public Sub CopyItem(ByRef PI_Unyo As AppContext.gtypUnyoInfo)
+        Public Sub CopyItem(ByRef PI_Unyo As FK01.gtypUnyoInfo)
             TAN_CD = PI_Unyo.TAN_CD
             PGID = PI_Unyo.PGID
             KEY_NM = PI_Unyo.KEY_NM

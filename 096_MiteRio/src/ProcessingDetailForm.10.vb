@@ -5,7 +5,7 @@ Imports GrapeCity.Win.Editors
 Imports FarPoint.Win.Spread
 
 Partial Public Class ProcessingDetailForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     Private Enum MyMode
         InitErr
@@ -97,7 +97,7 @@ Partial Public Class ProcessingDetailForm
             Dim intTblClm As Integer  'テーブルのカラム
 
             ' The work file is overwritten on every export, not appended to.
-            Using wrMkExpData As New IO.StreamWriter(AppContext.gstrMyTmpDirNm & "\\" & "wk_加工明細表ExpData" & ".txt", False, Encoding.GetEncoding("shift_jis"))
+            Using wrMkExpData As New IO.StreamWriter(FK01.gstrMyTmpDirNm & "\\" & "wk_加工明細表ExpData" & ".txt", False, Encoding.GetEncoding("shift_jis"))
 
                 strFormatStr = ""
                 ' The header comes from the same column list as the data rows, so header and
@@ -213,13 +213,13 @@ Partial Public Class ProcessingDetailForm
 
     Private Sub cboJoken_DropDownOpening(sender As Object, e As DropDownOpeningEventArgs) Handles cboJoken.DropDownOpening
         Dim strProcNm As String = ""
-        Dim wrJokenSelectForm As JokenSelectForm = Nothing
+        Dim wrJokenSelectForm As FRM_FK12_002 = Nothing
 
         Try
-            ' The built-in list is suppressed; conditions are picked in JokenSelectForm instead.
+            ' The built-in list is suppressed; conditions are picked in FRM_FK12_002 instead.
             e.Cancel = True
 
-            wrJokenSelectForm = New JokenSelectForm(cboJoken.Text, m_defaultJoken)
+            wrJokenSelectForm = New FRM_FK12_002(cboJoken.Text, m_defaultJoken)
 
             If wrJokenSelectForm.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
                 ' Widths must be saved before the new condition loads, because SaveColumnWidth

@@ -2,7 +2,7 @@ Imports FarPoint.Win.Spread
 Imports AdvanceSoftware.VBReport
 
 Partial Public Class ProcessingDetailForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     'プロジェクトID
 
@@ -24,7 +24,7 @@ Partial Public Class ProcessingDetailForm
     Private m_curKey() As String = {"", "", "", ""}
 
     '項目名称
-    Private m_keyNm() As String = {AppContext.gstrKaiRyk, "", "", ""}
+    Private m_keyNm() As String = {FK01.gstrKaiRyk, "", "", ""}
 
     Public Sub New()
         InitializeComponent()
@@ -40,22 +40,22 @@ Partial Public Class ProcessingDetailForm
             ' The saved window state is only partly restored. Maximized is reapplied, minimized is
             ' ignored, and the saved size and position are applied only to a normal window.
             ' Com05_IniGet returns 0 on success, and an empty value counts as not saved.
-            If IniFileHelper.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "WindowState", iniValue) = 0 And iniValue <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", iniValue) = 0 And iniValue <> "" Then
                 If iniValue = CStr(FormWindowState.Maximized) Then
                     WindowState = FormWindowState.Maximized
                 ElseIf iniValue <> CStr(FormWindowState.Minimized) Then
-                    If IniFileHelper.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenWidth", iniValue) = 0 And iniValue <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", iniValue) = 0 And iniValue <> "" Then
                         ' CInt throws on a non-numeric value. The Catch then reports the error and
                         ' sets DialogResult to Abort.
                         Me.Width = CInt(iniValue)
                     End If
-                    If IniFileHelper.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenHeight", iniValue) = 0 And iniValue <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", iniValue) = 0 And iniValue <> "" Then
                         Me.Height = CInt(iniValue)
                     End If
-                    If IniFileHelper.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenTop", iniValue) = 0 And iniValue <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", iniValue) = 0 And iniValue <> "" Then
                         Me.Top = CInt(iniValue)
                     End If
-                    If IniFileHelper.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenLeft", iniValue) = 0 And iniValue <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", iniValue) = 0 And iniValue <> "" Then
                         Me.Left = CInt(iniValue)
                     End If
                 End If
@@ -63,13 +63,13 @@ Partial Public Class ProcessingDetailForm
 
             ' Preview stays on unless the saved value is exactly "0", so a missing key or a failed
             ' read leaves it checked.
-            If IniFileHelper.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "Preview", iniValue) = 0 And iniValue = "0" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", iniValue) = 0 And iniValue = "0" Then
                 chkPreview.Checked = False
             Else
                 chkPreview.Checked = True
             End If
 
-            MDL_LZ65_Main.m_ExcelTemplateNm = "SeldaFen_ListFmt" & AppContext.gstrPgID & "_" & AppContext.gstrPgNm & ".xlsx"
+            MDL_LZ65_Main.m_ExcelTemplateNm = "FkHb_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
 
             ' Docking is laid out from the back of the z-order. pnlTitle, sent back last, docks
             ' first, then pnlFoot, then pnl1. spdMain fills the space that remains.
@@ -85,13 +85,13 @@ Partial Public Class ProcessingDetailForm
                 Exit Sub
             End If
 
-            If AppContext.FK01_GetKengen(C_MACINP_PGID, AppContext.gstrInpMan, m_nKyokaKbn_MacInp, errMsg) <> 0 Then
+            If FK01.FK01_GetKengen(C_MACINP_PGID, FK01.gstrInpMan, m_nKyokaKbn_MacInp, errMsg) <> 0 Then
                 Exit Sub
             End If
-            IniFileHelper.Com05_PathBuild(AppContext.gstrExeDirNm, C_MACINP_EXENAME, m_exePath_MacInp)
+            Com05.Com05_PathBuild(FK01.gstrExeDirNm, C_MACINP_EXENAME, m_exePath_MacInp)
 
             ' The combo must be filled before the loop below copies its items.
-            ComboBuilder.FK04_SetCombo_Denku_2(True, "K", "ON", errMsg, cboDenkuRm)
+            FK04.FK04_SetCombo_Denku_2(True, "K", "ON", errMsg, cboDenkuRm)
             sideBtnDenku.Enabled = True
             chkLstDenku.Items.Clear()
 
@@ -131,7 +131,7 @@ Partial Public Class ProcessingDetailForm
             ' set to "yyyyMM01", the first of the current month.
             txtDenYmdFr.Text = Now.ToString("yyyyMM", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "01"
             ' The day part "99" is handed to Com06_99toDD to build the end of the range.
-            txtDenYmdTo.Text = DateConverter.Com06_99toDD(Now.ToString("yyyyMM", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "99")
+            txtDenYmdTo.Text = Com06.Com06_99toDD(Now.ToString("yyyyMM", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "99")
             ChangeDateFrom.Text = ""
             ChangeDateTo.Text = ""
 
@@ -162,11 +162,11 @@ Partial Public Class ProcessingDetailForm
         Dim errMsg As String = ""
 
         Try
-            If AppContext.FK01_UpdateActivePG(AppContext.gstrPgID, Me.Handle, errMsg) < 0 Then
+            If FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, errMsg) < 0 Then
                 Exit Sub
             End If
 
-            ControlHelper.SetShortcuts(Me, GcShortcut1, Nothing, True)
+            CtlDef.SetShortcuts(Me, GcShortcut1, Nothing, True)
 
             SubChangeMode(MyMode.Init)
 
@@ -195,29 +195,29 @@ Partial Public Class ProcessingDetailForm
         End Try
 
         ' This stores the selected report type under ZenkaiJokenNm.
-        AppContext.FK01_WriteUnyoInfo("LZ65", AppContext.gstrInpMan, "ZenkaiJokenNm", cboJoken.SelectedItem.Text, errMsg, True, True, "", "", "", "")
+        FK01.FK01_WriteUnyoInfo("LZ65", FK01.gstrInpMan, "ZenkaiJokenNm", cboJoken.SelectedItem.Text, errMsg, True, True, "", "", "", "")
 
-        AppContext.FK01_WriteOpeLog("終了", "")
+        FK01.FK01_WriteOpeLog("終了", "")
 
         ' These keys are read back in the constructor. Size and position are written even when
         ' maximized, but they are reapplied only for a normal window.
-        IniFileHelper.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(WindowState))
-        IniFileHelper.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
-        IniFileHelper.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
-        IniFileHelper.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
-        IniFileHelper.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(WindowState))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
 
         If chkPreview.Checked Then
-            IniFileHelper.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "Preview", "1")
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", "1")
         Else
-            IniFileHelper.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "Preview", "0")
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", "0")
         End If
     End Sub
 
     Private Sub FRM_LZ65_001_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         ' F1 starts a search only when no dropdown is open and the form is enabled. The handler is
         ' called with Nothing for both arguments.
-        If Not ControlHelper.GetCustomControlIsDroppedDown(Me.ActiveControl) AndAlso Me.Enabled Then
+        If Not CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) AndAlso Me.Enabled Then
             Select Case e.KeyCode
                 Case Keys.F1
                     e.Handled = True

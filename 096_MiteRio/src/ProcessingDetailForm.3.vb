@@ -7,7 +7,7 @@ Imports FarPoint.Win.Spread.CellType
 Imports FarPoint.Win.Spread.Model
 
 Partial Public Class ProcessingDetailForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
 #Region "スプレッドデータ表示用"
 
@@ -239,7 +239,7 @@ Partial Public Class ProcessingDetailForm
             End If
 
             '操作ログ書き込み
-            Call AppContext.FK01_WriteOpeLog("集計" _
+            Call FK01.FK01_WriteOpeLog("集計" _
                             , cboJoken.Text _
                             & ", 伝票日付:  " & txtDenYmdFr.Text & " ～ " & txtDenYmdTo.Text _
                             & ", 仕入先コード: " & txtSirskCd.Text _
@@ -327,7 +327,7 @@ Partial Public Class ProcessingDetailForm
             spdMain.ActiveSheet.SetActiveCell(0, 0)
             spdMain.ShowActiveCell(VerticalPosition.Nearest, HorizontalPosition.Nearest)
 
-            Call AppContext.FK01_FncToTopGamen(Me.Handle, strMsg)
+            Call FK01.FK01_FncToTopGamen(Me.Handle, strMsg)
 
             ' The dialog is closed here on success; Finally closes it only when an early exit left
             ' it open.
@@ -347,7 +347,7 @@ Partial Public Class ProcessingDetailForm
             ' re-enabled and the message shown.
             Try
                 If Not m_frmSyori Is Nothing Then
-                    Call AppContext.FK01_FncToTopGamen(Me.Handle, "")
+                    Call FK01.FK01_FncToTopGamen(Me.Handle, "")
                     m_frmSyori.Close()
                     m_frmSyori = Nothing
                 End If

@@ -7,7 +7,7 @@ Imports FarPoint.Win
 Imports System.Reflection
 
 Partial Public Class ProcessingDetailForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
 #Region "データセット書き込み処理"
 

@@ -10,7 +10,7 @@ Imports GrapeCity.Win.Editors
 
 
 Partial Public Class ProcessingDetailForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
 #Region "モード変更"
 

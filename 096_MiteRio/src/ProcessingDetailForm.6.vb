@@ -2,7 +2,7 @@ Imports System.Drawing.Color
 Imports System.Text
 
 Partial Public Class ProcessingDetailForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
 #Region "プロパティ"
 
@@ -422,7 +422,7 @@ EXIT_PROC:
                         Select Case mData.format
                             ' 日付String値をyyyy/MM/ddに変換して印字
                             Case enmOutFormat.day
-                                .Cell("**項目", AddX, writeY).Value = DateConverter.Com06_DayFmt(DateConverter.Com06_99toDD(CStr(PI_row.Item(mData.fieldNm))))
+                                .Cell("**項目", AddX, writeY).Value = Com06.Com06_DayFmt(Com06.Com06_99toDD(CStr(PI_row.Item(mData.fieldNm))))
 
                             ' 年月(西暦)をyyyy年MM月に変換して印字
                             Case enmOutFormat.ym

@@ -1,6 +1,6 @@
 Imports System.Text
 Partial Public Class ProcessingDetailForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     ' 変数 ====================================
 
@@ -58,11 +58,11 @@ Partial Public Class ProcessingDetailForm
                     Select Case cd.fieldNm
                         Case "INSU"
                             .Cell("**項目", xlWk, ylWk).Attr.HorizontalAlignment = AdvanceSoftware.VBReport.HorizontalAlignment.DistributedJustify
-                            .Cell("**項目", xlWk, ylWk).Attr.Format = AppContext.gstrFmtSurSyosuDisp
+                            .Cell("**項目", xlWk, ylWk).Attr.Format = FK01.gstrFmtSurSyosuDisp
                             .Cell("**項目", xlWk, ylWk).Value = _groupTotals(PI_KeyNo).Insu
                         Case "JUR"
                             .Cell("**項目", xlWk, ylWk).Attr.HorizontalAlignment = AdvanceSoftware.VBReport.HorizontalAlignment.DistributedJustify
-                            .Cell("**項目", xlWk, ylWk).Attr.Format = AppContext.gstrFmtJurSyosuDisp
+                            .Cell("**項目", xlWk, ylWk).Attr.Format = FK01.gstrFmtJurSyosuDisp
                             .Cell("**項目", xlWk, ylWk).Value = _groupTotals(PI_KeyNo).Jur
                         Case "GENKA"
                             .Cell("**項目", xlWk, ylWk).Attr.HorizontalAlignment = AdvanceSoftware.VBReport.HorizontalAlignment.DistributedJustify
@@ -71,11 +71,11 @@ Partial Public Class ProcessingDetailForm
 
                         Case "ZAI_INSU"
                             .Cell("**項目", xlWk, ylWk).Attr.HorizontalAlignment = AdvanceSoftware.VBReport.HorizontalAlignment.DistributedJustify
-                            .Cell("**項目", xlWk, ylWk).Attr.Format = AppContext.gstrFmtSurSyosuDisp
+                            .Cell("**項目", xlWk, ylWk).Attr.Format = FK01.gstrFmtSurSyosuDisp
                             .Cell("**項目", xlWk, ylWk).Value = _groupTotals(PI_KeyNo).ZaiInsu
                         Case "ZAI_JUR"
                             .Cell("**項目", xlWk, ylWk).Attr.HorizontalAlignment = AdvanceSoftware.VBReport.HorizontalAlignment.DistributedJustify
-                            .Cell("**項目", xlWk, ylWk).Attr.Format = AppContext.gstrFmtJurSyosuDisp
+                            .Cell("**項目", xlWk, ylWk).Attr.Format = FK01.gstrFmtJurSyosuDisp
                             .Cell("**項目", xlWk, ylWk).Value = _groupTotals(PI_KeyNo).ZaiJur
                         Case "ZAI_GENKA"
                             .Cell("**項目", xlWk, ylWk).Attr.HorizontalAlignment = AdvanceSoftware.VBReport.HorizontalAlignment.DistributedJustify
@@ -85,11 +85,11 @@ Partial Public Class ProcessingDetailForm
                         '製品
                         Case "SEI_INSU"
                             .Cell("**項目", xlWk, ylWk).Attr.HorizontalAlignment = AdvanceSoftware.VBReport.HorizontalAlignment.DistributedJustify
-                            .Cell("**項目", xlWk, ylWk).Attr.Format = AppContext.gstrFmtSurSyosuDisp
+                            .Cell("**項目", xlWk, ylWk).Attr.Format = FK01.gstrFmtSurSyosuDisp
                             .Cell("**項目", xlWk, ylWk).Value = _groupTotals(PI_KeyNo).SeiInsu
                         Case "SEI_JUR"
                             .Cell("**項目", xlWk, ylWk).Attr.HorizontalAlignment = AdvanceSoftware.VBReport.HorizontalAlignment.DistributedJustify
-                            .Cell("**項目", xlWk, ylWk).Attr.Format = AppContext.gstrFmtJurSyosuDisp
+                            .Cell("**項目", xlWk, ylWk).Attr.Format = FK01.gstrFmtJurSyosuDisp
                             .Cell("**項目", xlWk, ylWk).Value = _groupTotals(PI_KeyNo).SeiJur
                         Case "SEI_GENKA"
                             .Cell("**項目", xlWk, ylWk).Attr.HorizontalAlignment = AdvanceSoftware.VBReport.HorizontalAlignment.DistributedJustify
@@ -100,7 +100,7 @@ Partial Public Class ProcessingDetailForm
                             'ﾊﾞｯｸｺｲﾙは重量と原価のみ
                         Case "SCR_JUR"
                             .Cell("**項目", xlWk, ylWk).Attr.HorizontalAlignment = AdvanceSoftware.VBReport.HorizontalAlignment.DistributedJustify
-                            .Cell("**項目", xlWk, ylWk).Attr.Format = AppContext.gstrFmtJurSyosuDisp
+                            .Cell("**項目", xlWk, ylWk).Attr.Format = FK01.gstrFmtJurSyosuDisp
                             .Cell("**項目", xlWk, ylWk).Value = _groupTotals(PI_KeyNo).ScrJur
                         Case "SCR_GENKA"
                             .Cell("**項目", xlWk, ylWk).Attr.HorizontalAlignment = AdvanceSoftware.VBReport.HorizontalAlignment.DistributedJustify
@@ -228,7 +228,7 @@ Partial Public Class ProcessingDetailForm
                 ' The progress maximum is the data row count, and CountUp is called once per row.
                 MDL_LZ65_Main.m_frmSyori.SetBarValue(dt.Rows.Count, 0, 0)
 
-                .FileName = AppContext.gstrXlsDirNm & "\" & MDL_LZ65_Main.m_ExcelTemplateNm
+                .FileName = FK01.gstrXlsDirNm & "\" & MDL_LZ65_Main.m_ExcelTemplateNm
 
                 .Report.Start(AdvanceSoftware.VBReport.ReportMode.Speed, "加工明細表")
 
@@ -243,8 +243,8 @@ Partial Public Class ProcessingDetailForm
                 m_xlsOutRowCount = 0
 
                 ' 別紙１ ====================
-                .Cell("**会社コード", 0, 0).Value = AppContext.gstrKaiCd
-                .Cell("**会社略名", 0, 0).Value = AppContext.gstrKaiRyk
+                .Cell("**会社コード", 0, 0).Value = FK01.gstrKaiCd
+                .Cell("**会社略名", 0, 0).Value = FK01.gstrKaiRyk
                 .Cell("**条件", 0, 0).Value = m_prtJoken.ToString
 
                 .Cell("**並べ替え１タイトル", 0, 0).Value = MDL_LZ65_Main.m_curJoken.Key(1)
@@ -360,8 +360,8 @@ Partial Public Class ProcessingDetailForm
                 .Page.Repeat(1, MDL_LZ65_Main.m_curJoken.PageRowCount)
 
                 ' ヘッダー漏れが無いように念のため
-                .Cell("**会社コード", 0, 0).Value = AppContext.gstrKaiCd
-                .Cell("**会社略名", 0, 0).Value = AppContext.gstrKaiRyk
+                .Cell("**会社コード", 0, 0).Value = FK01.gstrKaiCd
+                .Cell("**会社略名", 0, 0).Value = FK01.gstrKaiRyk
                 .Cell("**条件", 0, 0).Value = m_prtJoken.ToString
 
                 .Cell("**並べ替え１タイトル", 0, 0).Value = MDL_LZ65_Main.m_curJoken.Key(1)
@@ -430,12 +430,12 @@ Partial Public Class ProcessingDetailForm
                 .Cell("**並べ替え３コード", 0, hyoShowIdx).Value = CStr(PI_row.Item("KEY3_CD")).Trim
                 .Cell("**並べ替え３名称", 0, hyoShowIdx).Value = CStr(PI_row.Item("KEY3_NM"))
 
-                .Cell("**材料員数", 0, hyoShowIdx).Attr.Format = AppContext.gstrFmtSurSyosuDisp
-                .Cell("**製品員数", 0, hyoShowIdx).Attr.Format = AppContext.gstrFmtSurSyosuDisp
-                .Cell("**ﾊﾞｯｸｺｲﾙ員数", 0, hyoShowIdx).Attr.Format = AppContext.gstrFmtSurSyosuDisp
-                .Cell("**材料重量", 0, hyoShowIdx).Attr.Format = AppContext.gstrFmtJurSyosuDisp
-                .Cell("**製品重量", 0, hyoShowIdx).Attr.Format = AppContext.gstrFmtJurSyosuDisp
-                .Cell("**ﾊﾞｯｸｺｲﾙ重量", 0, hyoShowIdx).Attr.Format = AppContext.gstrFmtJurSyosuDisp
+                .Cell("**材料員数", 0, hyoShowIdx).Attr.Format = FK01.gstrFmtSurSyosuDisp
+                .Cell("**製品員数", 0, hyoShowIdx).Attr.Format = FK01.gstrFmtSurSyosuDisp
+                .Cell("**ﾊﾞｯｸｺｲﾙ員数", 0, hyoShowIdx).Attr.Format = FK01.gstrFmtSurSyosuDisp
+                .Cell("**材料重量", 0, hyoShowIdx).Attr.Format = FK01.gstrFmtJurSyosuDisp
+                .Cell("**製品重量", 0, hyoShowIdx).Attr.Format = FK01.gstrFmtJurSyosuDisp
+                .Cell("**ﾊﾞｯｸｺｲﾙ重量", 0, hyoShowIdx).Attr.Format = FK01.gstrFmtJurSyosuDisp
                 .Cell("**材料原価", 0, hyoShowIdx).Attr.Format = "#,##0"
                 .Cell("**製品原価", 0, hyoShowIdx).Attr.Format = "#,##0"
                 .Cell("**ﾊﾞｯｸｺｲﾙ原価", 0, hyoShowIdx).Attr.Format = "#,##0"

@@ -1,7 +1,7 @@
 Imports FarPoint.Win.Spread
 
 Partial Public Class ProcessingDetailForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' 出力エクセル項目設定（加工明細表ピボット）
@@ -9,11 +9,11 @@ Partial Public Class ProcessingDetailForm
     ''' <remarks></remarks>
     Private Sub SubSetExportCol_Pivt()
 
-        Dim wTypExpCol As ExportColumns.gtypExpCol
+        Dim wTypExpCol As FK12.gtypExpCol
 
         ' A new list on every call, so repeated calls never append duplicates. Entries stay in
         ' the order of the Add calls, so moving a block moves that column.
-        gusrFK12_ColPivt = New List(Of ExportColumns.gtypExpCol)
+        gusrFK12_ColPivt = New List(Of FK12.gtypExpCol)
 
         With wTypExpCol
 
@@ -24,7 +24,7 @@ Partial Public Class ProcessingDetailForm
             .SaveColNm = "DEN_NO"
             ' Exported as text so Excel does not turn number-like codes into numbers and drop
             ' leading zeros.
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             '受注No
@@ -32,7 +32,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = "受注No"
             .SqlColNm = "HD.JYU_NO"
             .SaveColNm = "JYU_NO"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             '加工先コード・加工先略名
@@ -43,7 +43,7 @@ Partial Public Class ProcessingDetailForm
             ' columns it is the column name without its table prefix. Keep the two in step
             ' when editing either.
             .SaveColNm = "SIRSK_RM"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             '加工先名１
@@ -51,7 +51,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = "加工先名１"
             .SqlColNm = "HD.SIRSK_NM1"
             .SaveColNm = "SIRSK_NM1"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             '加工先名２
@@ -59,7 +59,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = "加工先名２"
             .SqlColNm = "HD.SIRSK_NM2"
             .SaveColNm = "SIRSK_NM2"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             '加工区分
@@ -69,7 +69,7 @@ Partial Public Class ProcessingDetailForm
             ' and shows the second label.
             .SqlColNm = "CASE HD.KAKOU_FL WHEN 0 THEN '依頼' ELSE '実績' END AS KAKOU_FL"
             .SaveColNm = "KAKOU_FL"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             '材料種別
@@ -79,7 +79,7 @@ Partial Public Class ProcessingDetailForm
             ' included, gives the second.
             .SqlColNm = "CASE HD.ZAI_SYU_FL WHEN 0 THEN '自社' ELSE '賃加工' END AS ZAI_SYU_FL"
             .SaveColNm = "ZAI_SYU_FL"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             '加工種別コード・加工種別名
@@ -90,7 +90,7 @@ Partial Public Class ProcessingDetailForm
             ' would be blank.
             .SqlColNm = "(HD.KAKOUSYU_CD + ' ' + IsNull(M68.KAKOUSYU_NM, '')) AS KAKOUSYU_CD_RM "
             .SaveColNm = "KAKOUSYU_CD_RM"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             'スクラップ区分
@@ -100,7 +100,7 @@ Partial Public Class ProcessingDetailForm
             ' joined tables or the query becomes ambiguous.
             .SqlColNm = "CASE SCRAP_FL WHEN 0 THEN '算出しない' ELSE '算出する' END AS SCRAP_FL"
             .SaveColNm = "SCRAP_FL"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             '担当コード・担当略名
@@ -108,7 +108,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = "担当コード・担当略名"
             .SqlColNm = "(HD.TAN_CD + ' ' + IsNull(M29.TAN_RM, '')) AS TAN_CD_RM "
             .SaveColNm = "TAN_CD_RM"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             '事業所コード・事業所略名
@@ -116,7 +116,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = "事業所コード・事業所略名"
             .SqlColNm = "(HD.JIGYOU_CD + ' ' + IsNull(M20.JIGYOU_RM, '')) AS JIGYOU_CD_RM "
             .SaveColNm = "JIGYOU_CD_RM"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             'ご担当者名
@@ -124,7 +124,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = "ご担当者名"
             .SqlColNm = "HD.GOTANTOU"
             .SaveColNm = "GOTANTOU"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             '納入先ｺｰﾄﾞ
@@ -132,7 +132,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = "納入先ｺｰﾄﾞ"
             .SqlColNm = "HD.NOUNYU_CD"
             .SaveColNm = "NOUNYU_CD"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             '納入先名１
@@ -140,7 +140,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = "納入先名１"
             .SqlColNm = "HD.NOUNYU_NM1"
             .SaveColNm = "NOUNYU_NM1"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             '納入先名２
@@ -148,7 +148,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = "納入先名２"
             .SqlColNm = "HD.NOUNYU_NM2"
             .SaveColNm = "NOUNYU_NM2"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             '伝票年月
@@ -158,7 +158,7 @@ Partial Public Class ProcessingDetailForm
             ' leaves year and month, so 20XX0315 becomes 20XX03.
             .SqlColNm = "CONVERT(CHAR(6), HD.DEN_YMD) AS DEN_YM "
             .SaveColNm = "DEN_YM"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             '伝票日付
@@ -166,7 +166,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = "伝票日付"
             .SqlColNm = "HD.DEN_YMD"
             .SaveColNm = "DEN_YMD"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             '納期
@@ -174,7 +174,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = "納期"
             .SqlColNm = "HD.NOUKI_YMD"
             .SaveColNm = "NOUKI_YMD"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             '加工完成日
@@ -182,7 +182,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = "加工完成日"
             .SqlColNm = "HD.KANRYO_YMD"
             .SaveColNm = "KANRYO_YMD"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             '詳細項目
@@ -192,7 +192,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = "詳細項目_" & gstrKAKOU_REMARKS_1_TITLE
             .SqlColNm = "HD.REMARKS_1"
             .SaveColNm = "REMARKS_1"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             '詳細項目
@@ -200,7 +200,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = "詳細項目_" & gstrKAKOU_REMARKS_2_TITLE
             .SqlColNm = "HD.REMARKS_2"
             .SaveColNm = "REMARKS_2"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             '詳細項目
@@ -208,7 +208,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = "詳細項目_" & gstrKAKOU_REMARKS_3_TITLE
             .SqlColNm = "HD.REMARKS_3"
             .SaveColNm = "REMARKS_3"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             '詳細項目
@@ -216,7 +216,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = "詳細項目_" & gstrKAKOU_REMARKS_4_TITLE
             .SqlColNm = "HD.REMARKS_4"
             .SaveColNm = "REMARKS_4"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             '詳細項目
@@ -224,7 +224,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = "詳細項目_" & gstrKAKOU_REMARKS_5_TITLE
             .SqlColNm = "HD.REMARKS_5"
             .SaveColNm = "REMARKS_5"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             '詳細項目
@@ -232,7 +232,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = "詳細項目_" & gstrKAKOU_REMARKS_6_TITLE
             .SqlColNm = "HD.REMARKS_6"
             .SaveColNm = "REMARKS_6"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             '詳細項目
@@ -240,7 +240,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = "詳細項目_" & gstrKAKOU_REMARKS_7_TITLE
             .SqlColNm = "HD.REMARKS_7"
             .SaveColNm = "REMARKS_7"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             '詳細項目
@@ -248,7 +248,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = "詳細項目_" & gstrKAKOU_REMARKS_8_TITLE
             .SqlColNm = "HD.REMARKS_8"
             .SaveColNm = "REMARKS_8"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             '詳細項目
@@ -256,7 +256,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = "詳細項目_" & gstrKAKOU_REMARKS_9_TITLE
             .SqlColNm = "HD.REMARKS_9"
             .SaveColNm = "REMARKS_9"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             '詳細項目
@@ -264,7 +264,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = "詳細項目_" & gstrKAKOU_REMARKS_10_TITLE
             .SqlColNm = "HD.REMARKS_10"
             .SaveColNm = "REMARKS_10"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             '詳細項目
@@ -272,7 +272,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = "詳細項目_" & gstrKAKOU_REMARKS_11_TITLE
             .SqlColNm = "HD.REMARKS_11"
             .SaveColNm = "REMARKS_11"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             '詳細項目
@@ -280,7 +280,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = "詳細項目_" & gstrKAKOU_REMARKS_12_TITLE
             .SqlColNm = "HD.REMARKS_12"
             .SaveColNm = "REMARKS_12"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             '伝区・伝区略称
@@ -288,7 +288,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = "伝区・伝区略称"
             .SqlColNm = "(BD.DENKU_CD + ' ' + C06.DENKU_RM) AS DENKU_CD_NM "
             .SaveColNm = "DENKU_CD_NM"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             'グルーフ゜No
@@ -298,7 +298,7 @@ Partial Public Class ProcessingDetailForm
             .SaveColNm = "GROUP_NO"
             ' General rather than text, so Excel treats the group number as a number, unlike
             ' the code columns around it.
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlGeneral
+            .XlsDataType = FK12.enmExpExcelFormat.xlGeneral
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             '商品コード・商品略名 
@@ -306,7 +306,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = "商品コード・商品略名"
             .SqlColNm = "(BD.HIN_CD + ' '  + M52.HIN_RM) AS HIN_CD_RM "
             .SaveColNm = "HIN_CD_RM"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             'LotNo
@@ -314,7 +314,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = "LotNo"
             .SqlColNm = "BD.LOT_NO"
             .SaveColNm = "LOT_NO"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             'Lot連番
@@ -322,7 +322,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = "Lot連番"
             .SqlColNm = "BD.LOT_RENBAN"
             .SaveColNm = "LOT_RENBAN"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlGeneral
+            .XlsDataType = FK12.enmExpExcelFormat.xlGeneral
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             '品名
@@ -330,7 +330,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = "品名"
             .SqlColNm = "BD.HIN_NM1"
             .SaveColNm = "HIN_NM1"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             '規格
@@ -340,7 +340,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = gstrKIKAKU_TITLE
             .SqlColNm = "BD.KIKAKU"
             .SaveColNm = "KIKAKU"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             '寸法１
@@ -348,7 +348,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = "寸法１"
             .SqlColNm = "BD.SUNPOU_1"
             .SaveColNm = "SUNPOU_1"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlGeneral
+            .XlsDataType = FK12.enmExpExcelFormat.xlGeneral
             .FormatStr = gstrFmtSunpouSyosuDisp
             ' SyosuKeta is the digit count written into the helper file by
             ' FncMakeExportTxt_Fmt; keep it consistent with the digits in FormatStr.
@@ -360,7 +360,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = "寸法１公差（＋）"
             .SqlColNm = "BD.KOUSA_1_P"
             .SaveColNm = "KOUSA_1_P"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlGeneral
+            .XlsDataType = FK12.enmExpExcelFormat.xlGeneral
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             '寸法１公差（－）
@@ -368,7 +368,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = "寸法１公差（－）"
             .SqlColNm = "BD.KOUSA_1_N"
             .SaveColNm = "KOUSA_1_N"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlGeneral
+            .XlsDataType = FK12.enmExpExcelFormat.xlGeneral
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             '寸法２
@@ -376,7 +376,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = "寸法２"
             .SqlColNm = "BD.SUNPOU_2"
             .SaveColNm = "SUNPOU_2"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlGeneral
+            .XlsDataType = FK12.enmExpExcelFormat.xlGeneral
             .FormatStr = gstrFmtSunpouSyosuDisp
             .SyosuKeta = 2
             gusrFK12_ColPivt.Add(wTypExpCol)
@@ -386,7 +386,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = "寸法２公差（＋）"
             .SqlColNm = "BD.KOUSA_2_P"
             .SaveColNm = "KOUSA_2_P"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlGeneral
+            .XlsDataType = FK12.enmExpExcelFormat.xlGeneral
             ' Tolerance columns use three decimal digits, where the dimensions use two.
             .FormatStr = gstrFmtKousaSyosuDisp
             .SyosuKeta = 3
@@ -397,7 +397,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = "寸法２公差（－）"
             .SqlColNm = "BD.KOUSA_2_N"
             .SaveColNm = "KOUSA_2_N"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlGeneral
+            .XlsDataType = FK12.enmExpExcelFormat.xlGeneral
             .FormatStr = gstrFmtKousaSyosuDisp
             .SyosuKeta = 3
             gusrFK12_ColPivt.Add(wTypExpCol)
@@ -407,7 +407,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = "長さ"
             .SqlColNm = "BD.SUNPOU_4"
             .SaveColNm = "SUNPOU_4"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlGeneral
+            .XlsDataType = FK12.enmExpExcelFormat.xlGeneral
             .FormatStr = gstrFmtSunpouSyosuDisp
             .SyosuKeta = 2
             gusrFK12_ColPivt.Add(wTypExpCol)
@@ -417,7 +417,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = "長さ公差（＋）"
             .SqlColNm = "BD.KOUSA_4_P"
             .SaveColNm = "KOUSA_4_P"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlGeneral
+            .XlsDataType = FK12.enmExpExcelFormat.xlGeneral
             .FormatStr = gstrFmtKousaSyosuDisp
             .SyosuKeta = 3
             gusrFK12_ColPivt.Add(wTypExpCol)
@@ -427,7 +427,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = "長さ公差（－）"
             .SqlColNm = "BD.KOUSA_4_N"
             .SaveColNm = "KOUSA_4_N"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlGeneral
+            .XlsDataType = FK12.enmExpExcelFormat.xlGeneral
             .FormatStr = gstrFmtKousaSyosuDisp
             .SyosuKeta = 3
             gusrFK12_ColPivt.Add(wTypExpCol)
@@ -437,7 +437,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = "単位重量"
             .SqlColNm = "BD.TANI_JUR"
             .SaveColNm = "TANI_JUR"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlGeneral
+            .XlsDataType = FK12.enmExpExcelFormat.xlGeneral
             .FormatStr = gstrFmtTaniJurSyosuDisp
             ' Unit weight is fixed at six decimal digits and does not follow a system setting.
             .SyosuKeta = 6
@@ -448,7 +448,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = "員数"
             .SqlColNm = "BD.INSU"
             .SaveColNm = "INSU"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlGeneral
+            .XlsDataType = FK12.enmExpExcelFormat.xlGeneral
             .FormatStr = gstrFmtSurSyosuDisp
             ' Quantity digits come from the shared setting, so they change with it rather than
             ' with this list.
@@ -460,7 +460,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = "重量"
             .SqlColNm = "BD.JUR"
             .SaveColNm = "JUR"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlGeneral
+            .XlsDataType = FK12.enmExpExcelFormat.xlGeneral
             .FormatStr = gstrFmtJurSyosuDisp
             ' Weight digits come from the shared setting, like quantity.
             .SyosuKeta = gKetaJUR_SYOSU_DISP
@@ -471,7 +471,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = "単位"
             .SqlColNm = "BD.SUR_TANI_NM"
             .SaveColNm = "SUR_TANI_NM"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             '原単価区分
@@ -479,7 +479,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = "原単価区分"
             .SqlColNm = "BD.G_TANKA_KBN"
             .SaveColNm = "G_TANKA_KBN"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             '原単価
@@ -487,7 +487,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = "原単価"
             .SqlColNm = "BD.GENTANKA"
             .SaveColNm = "GENTANKA"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlGeneral
+            .XlsDataType = FK12.enmExpExcelFormat.xlGeneral
             .FormatStr = gstrFmtTankaSyosuDisp
             ' Unit price digits come from the shared setting as well.
             .SyosuKeta = gKetaTANKA_SYOSU_DISP
@@ -498,8 +498,8 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = "原価"
             .SqlColNm = "BD.GENKA"
             .SaveColNm = "GENKA"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlGeneral
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlGeneral
+            .XlsDataType = FK12.enmExpExcelFormat.xlGeneral
+            .XlsDataType = FK12.enmExpExcelFormat.xlGeneral
             ' Cost is shown as whole numbers with thousands separators. SyosuKeta is left at
             ' 0, so the helper file writes an empty digits field for it.
             .FormatStr = "#,##0"
@@ -510,7 +510,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = "備考"
             .SqlColNm = "BD.BIKOU"
             .SaveColNm = "BIKOU"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             '倉庫コード・倉庫略名
@@ -518,7 +518,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = "倉庫コード・倉庫略名"
             .SqlColNm = "(BD.SOUKO_CD + ' ' + IsNull(M50.SOUKO_RM, '')) AS SOUKO_CD_RM "
             .SaveColNm = "SOUKO_CD_RM"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             'MAKERｺｰﾄﾞ・MAKER正式名
@@ -528,7 +528,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = gstrHIN_BNR1 & "ｺｰﾄﾞ・" & gstrHIN_BNR1 & "名"
             .SqlColNm = "(M52.HIN_BNR_CD1 + ' ' + IsNull(M51_1.HIN_BNR_NM, '')) AS HIN_BNR_CD_NM1 "
             .SaveColNm = "HIN_BNR_CD_NM1"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             'LITEMｺｰﾄﾞ・LITEM名
@@ -536,7 +536,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = gstrHIN_BNR2 & "ｺｰﾄﾞ・" & gstrHIN_BNR2 & "名"
             .SqlColNm = "(M52.HIN_BNR_CD2 + ' ' + IsNull(M51_2.HIN_BNR_NM, '')) AS HIN_BNR_CD_NM2 "
             .SaveColNm = "HIN_BNR_CD_NM2"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             'MITEMｺｰﾄﾞ・MITEM正式名
@@ -544,7 +544,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = gstrHIN_BNR3 & "ｺｰﾄﾞ・" & gstrHIN_BNR3 & "名"
             .SqlColNm = "(M52.HIN_BNR_CD3 + ' ' + IsNull(M51_3.HIN_BNR_NM, '')) AS HIN_BNR_CD_NM3 "
             .SaveColNm = "HIN_BNR_CD_NM3"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             'SITEMｺｰﾄﾞ・SITEM正式名
@@ -552,7 +552,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = gstrHIN_BNR4 & "ｺｰﾄﾞ・" & gstrHIN_BNR4 & "名"
             .SqlColNm = "(M52.HIN_BNR_CD4 + ' ' + IsNull(M51_4.HIN_BNR_NM, '')) AS HIN_BNR_CD_NM4 "
             .SaveColNm = "HIN_BNR_CD_NM4"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             'EITEMｺｰﾄﾞ・EITEM正式名
@@ -560,7 +560,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = gstrHIN_BNR5 & "ｺｰﾄﾞ・" & gstrHIN_BNR5 & "名"
             .SqlColNm = "(M52.HIN_BNR_CD5 + ' ' + IsNull(M51_5.HIN_BNR_NM, '')) AS HIN_BNR_CD_NM5 "
             .SaveColNm = "HIN_BNR_CD_NM5"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             'TITEMｺｰﾄﾞ・TITEM正式名
@@ -568,7 +568,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = gstrHIN_BNR6 & "ｺｰﾄﾞ・" & gstrHIN_BNR6 & "名"
             .SqlColNm = "(M52.HIN_BNR_CD6 + ' ' + IsNull(M51_6.HIN_BNR_NM, '')) AS HIN_BNR_CD_NM6 "
             .SaveColNm = "HIN_BNR_CD_NM6"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             'Lot区分
@@ -576,7 +576,7 @@ Partial Public Class ProcessingDetailForm
             .JpnColNm = "Lot区分"
             .SqlColNm = "ISNULL(CASE M52.LOT_FL WHEN 0 THEN '通常商品' ELSE 'LOT商品' END ,'') AS LOT_FL"
             .SaveColNm = "LOT_FL"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(wTypExpCol)
 
             '比重
@@ -585,7 +585,7 @@ Partial Public Class ProcessingDetailForm
             ' Shows 0 when there is no matching M11 row instead of an empty cell.
             .SqlColNm = "ISNULL(M11.HIJYU,0) AS HIJYU"
             .SaveColNm = "HIJYU"
-            .XlsDataType = ExportColumns.enmExpExcelFormat.xlGeneral
+            .XlsDataType = FK12.enmExpExcelFormat.xlGeneral
             gusrFK12_ColPivt.Add(wTypExpCol)
 
         End With

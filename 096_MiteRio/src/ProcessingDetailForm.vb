@@ -6,7 +6,7 @@ Imports FarPoint.Win.Spread
 
 <Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Public Class ProcessingDetailForm
-    Inherits MiteRio.BaseForm
+    Inherits MiteRio.FRM_COM01_001
 
     ''' <summary>
     ''' Container for designer-created components that need disposal; it is released together with
@@ -66,7 +66,7 @@ Partial Public Class ProcessingDetailForm
 
     'マクロ入力関連
     Private Const C_MACINP_PGID As String = "D65"
-    Private Const C_MACINP_EXENAME As String = "SeldaFen_D65.exe"
+    Private Const C_MACINP_EXENAME As String = "FkHb_D65.exe"
 
     ''' <summary>
     ''' The leading backslash lets both file names be appended directly to a folder path that has no

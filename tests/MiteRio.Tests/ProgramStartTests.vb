@@ -36,6 +36,8 @@ Public Class ProgramStartTests
     <InlineData("M55")>
     <InlineData("LZ31")>
     <InlineData("LU06")>
+    <InlineData("LZ12")>
+    <InlineData("LU31")>
     Public Sub Program_starts_from_the_menu_and_shows_its_main_form(ByVal PI_PgId As String)
         Using runner As New ProgramRunner(PI_PgId)
             Dim handle As IntPtr = runner.Start()
