@@ -462,4 +462,18 @@ Public Module FK12
         Return intRtn
     End Function
 
+    '出力項目の区分値(加工明細表の出力項目で使用)
+    Public Enum enmKAKOU_FL As Integer
+        IRAISyo = 0     '依頼
+    End Enum
+    Public Enum enmZAISHU_FL As Integer
+        JISYA = 0       '自社
+    End Enum
+    Public Enum enmSCRAP_FL As Integer
+        HOUKATU = 0     '算出しない
+    End Enum
+    Public Enum enmLOT_FL As Integer
+        NOMAL = 0       '通常商品
+    End Enum
+
 End Module

@@ -136,6 +136,18 @@ public static class Lexer
             if (c == '\uFF08') c = '(';
             else if (c == '\uFF09') c = ')';
             else if (c == '\uFF0C' || c == '\u3001') c = ',';
+            // SQL Server reads "< =", "> =", "< >" and "! =" (blanks between the two signs) as one operator
+            if (c is '<' or '>' or '!')
+            {
+                int k = i + 1;
+                while (k < n && (sql[k] == ' ' || sql[k] == '\t' || sql[k] == '\u3000')) k++;
+                if (k > i + 1 && k < n && (sql[k] == '=' || (c == '<' && sql[k] == '>')))
+                {
+                    list.Add(Node.Op(c.ToString() + sql[k]));
+                    i = k + 1;
+                    continue;
+                }
+            }
             list.Add(Node.Op(c.ToString()));
             i++;
         }

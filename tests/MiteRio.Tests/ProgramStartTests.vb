@@ -38,6 +38,9 @@ Public Class ProgramStartTests
     <InlineData("LU06")>
     <InlineData("LZ12")>
     <InlineData("LU31")>
+    <InlineData("LZ11")>
+    <InlineData("LZ13")>
+    <InlineData("LZ65")>
     Public Sub Program_starts_from_the_menu_and_shows_its_main_form(ByVal PI_PgId As String)
         Using runner As New ProgramRunner(PI_PgId)
             Dim handle As IntPtr = runner.Start()
