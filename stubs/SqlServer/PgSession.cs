@@ -87,8 +87,19 @@ public sealed class SchemaCache : ISchema
     }
 
     public bool HasTable(string table) => _cols.ContainsKey(table);
-    public char ColumnKind(string table, string column) =>
-        table != null && _cols.TryGetValue(table, out var d) && d.TryGetValue(column, out var k) ? k : '\0';
+    public char ColumnKind(string table, string column)
+    {
+        if (table != null) return _cols.TryGetValue(table, out var d) && d.TryGetValue(column, out var k) ? k : '\0';
+        // no table known (a derived table's alias): the kind the column has in every table that holds it
+        char kind = '\0';
+        foreach (var cols in _cols.Values)
+        {
+            if (!cols.TryGetValue(column, out var k2)) continue;
+            if (kind == '\0') kind = k2;
+            else if (kind != k2) return '\0';
+        }
+        return kind;
+    }
     public IReadOnlyList<string> Columns(string table) => _order.TryGetValue(table, out var l) ? l : null;
     public string Spelling(string lowerName) => _spell.TryGetValue(lowerName, out var s) ? s : null;
 }

@@ -840,7 +840,7 @@ public sealed class Translator
         string c = AsciiLower(col);
         if (qualifier != null)
         {
-            return _aliases.TryGetValue(AsciiLower(qualifier), out var tbl) ? _schema.ColumnKind(tbl, c) : '\0';
+            return _aliases.TryGetValue(AsciiLower(qualifier), out var tbl) ? _schema.ColumnKind(tbl, c) : _schema.ColumnKind(null, c);
         }
         foreach (var tbl in _aliases.Values.Distinct())
         {

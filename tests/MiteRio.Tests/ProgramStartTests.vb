@@ -41,6 +41,7 @@ Public Class ProgramStartTests
     <InlineData("LZ11")>
     <InlineData("LZ13")>
     <InlineData("LZ65")>
+    <InlineData("LZ61")>
     Public Sub Program_starts_from_the_menu_and_shows_its_main_form(ByVal PI_PgId As String)
         Using runner As New ProgramRunner(PI_PgId)
             Dim handle As IntPtr = runner.Start()
