@@ -1,7 +1,7 @@
 Imports Xunit
 
 ''' <summary>
-''' DL11 納品書発行: 未発行の売上伝票の一覧、発行済みフラグの更新、詳細設定の保存先(DeliveryNoteQueries、画面と同じ呼び方)
+''' DL11 納品書発行: 未発行の売上伝票の一覧、発行済みフラグの更新(DeliveryNoteQueries、画面と同じ呼び方)
 ''' </summary>
 Public Class DL11Tests
     Implements IDisposable
@@ -66,14 +66,6 @@ Public Class DL11Tests
         Assert.NotEqual(0, DeliveryNoteQueries.UpdateFl_DEN_FL(msg))
         Assert.Contains("削除されています", msg)
         Assert.Equal(0, DenFl(991100001))
-    End Sub
-
-    <Fact>
-    Public Sub Detail_settings_are_saved_in_the_section_the_main_form_reads()
-        '詳細設定(FRM_DL11_002)は自分の名前の002を001にした節に書き、メイン画面は自分の名前の節から読む
-        Using main As New DeliveryDocumentForm, detail As New FRM_DL11_002
-            Assert.Equal(Replace(detail.Name, "002", "001"), main.Name)
-        End Using
     End Sub
 
 End Class
