@@ -1,0 +1,71 @@
+Imports Xunit
+
+''' <summary>
+''' LZ61 生産明細表: 既定条件(伝票No別明細表４行形式)での生産データ読み込み(CellDefinitions、画面と同じ呼び方)
+''' </summary>
+Public Class LZ61Tests
+    Implements IDisposable
+
+    Public Sub New()
+        ProgramRunner.InitFK01()
+        Cleanup()
+        FK01.gcnnMain.RunSql("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM) VALUES ('0001', 'TLZ61HIN', N'テスト完成品61')")
+        '151 未着手, 152 生産中, 153 完了 は期間内、154 は期間外
+        FK01.gcnnMain.RunSql("INSERT INTO D61_PRD_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, KANSEIHIN_CD, PRD_STATE) VALUES " &
+                             "('0001', 996151, 996151, '20980201', 'TLZ61HIN', 0), " &
+                             "('0001', 996152, 996152, '20980210', 'TLZ61HIN', 1), " &
+                             "('0001', 996153, 996153, '20980228', 'TLZ61HIN', 2), " &
+                             "('0001', 996154, 996154, '20980301', 'TLZ61HIN', 1)")
+        FK01.gcnnMain.RunSql("INSERT INTO D62_PRD_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, HIN_CD) VALUES " &
+                             "('0001', 996151, 1, 1, 'TLZ61HIN'), ('0001', 996151, 2, 2, 'TLZ61HIN'), " &
+                             "('0001', 996152, 1, 1, 'TLZ61HIN'), ('0001', 996153, 1, 1, 'TLZ61HIN'), " &
+                             "('0001', 996154, 1, 1, 'TLZ61HIN')")
+    End Sub
+
+    Private Sub Cleanup()
+        FK01.gcnnMain.RunSql("DELETE FROM D62_PRD_BD WHERE KAISYA_CD = '0001' AND DATA_NO BETWEEN 996151 AND 996154")
+        FK01.gcnnMain.RunSql("DELETE FROM D61_PRD_HD WHERE KAISYA_CD = '0001' AND DATA_NO BETWEEN 996151 AND 996154")
+        FK01.gcnnMain.RunSql("DELETE FROM M52_HIN WHERE KAISYA_CD = '0001' AND HIN_CD = 'TLZ61HIN'")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Cleanup()
+    End Sub
+
+    Private Function Load(ByVal PI_Mi As Boolean, ByVal PI_Start As Boolean, ByVal PI_Finish As Boolean) As String()
+        Dim j As CellDefinitions.Joken = Nothing
+        Dim msg As String = ""
+        Assert.True(CellDefinitions.SetDefaultJoken(j, MDL_LZ61_Main.C_DEFAULT_JOKEN_DEN_4, msg) = 0, msg)
+        j.JigyouCd = ""
+        j.DenYmdFr = "20980201"
+        j.DenYmdTo = "20980228"
+        j.PrdState_Mi = PI_Mi
+        j.PrdState_Start = PI_Start
+        j.PrdState_Finish = PI_Finish
+        Dim ds As New DataSet
+        Assert.True(CellDefinitions.GetData(j, ds, msg) = 0, msg)
+        Assert.Equal("DEN_NO", j.ColNm_Key(1))
+        Return ds.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) CInt(r("DATA_NO")) & "-" & CInt(r("LINE_NO")) & ":" & CStr(r("PRD_STATE_NM"))).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub Slips_in_the_date_range_are_listed_by_slip_number_with_their_lines()
+        Assert.Equal(New String() {"996151-1:未着手", "996151-2:未着手", "996152-1:生産中", "996153-1:完了"},
+                     Load(True, True, True))
+    End Sub
+
+    <Fact>
+    Public Sub The_state_filter_narrows_the_list()
+        '既定は生産中と完了だけ
+        Assert.Equal(New String() {"996152-1:生産中", "996153-1:完了"}, Load(False, True, True))
+        Assert.Equal(New String() {"996151-1:未着手", "996151-2:未着手"}, Load(True, False, False))
+    End Sub
+
+    <Fact>
+    Public Sub An_unknown_report_name_is_refused()
+        Dim j As CellDefinitions.Joken = Nothing
+        Dim msg As String = ""
+        Assert.Equal(-255, CellDefinitions.SetDefaultJoken(j, "存在しない帳票", msg))
+    End Sub
+
+End Class
