@@ -1,8 +1,8 @@
     using System.Data;
     using static MiteRio.FK01;
-    using Com01Def;
-    using FKDef;
-    using static FKDef.KzFunction;
+    using static MiteRio.Com01Def;
+    using static MiteRio.FKDef;
+    using static MiteRio.FKDef.KzFunction;
 
     namespace MiteRio
     {

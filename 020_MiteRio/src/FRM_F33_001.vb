@@ -613,7 +613,7 @@ Public Class FRM_F33_001
 
             '-----------------------------------------------------------
             'SHOW SANSYO呼ぶだし
-            If ShowSansyo(Me, "LotNo", typColSet, LD_Data, PO_SelIdx, True) <> 0 Then
+            If FK05.ShowSansyo(Me, "LotNo", typColSet, LD_Data, PO_SelIdx, True) <> 0 Then
                 Exit Try
             End If
 

@@ -250,7 +250,7 @@ namespace MiteRio
                         //----------------------------------
                         // 共通ロジック
                         //----------------------------------
-                        Com09.SetFocusToNextControl(this, pnlHd);
+                        Com09.SetFocusToNextControl(this, pnlHd, true, true, true);
                     }
 
                     PO_TargetCtl = null;
@@ -524,7 +524,7 @@ namespace MiteRio
                         //----------------------------------
                         // 共通ロジック
                         //----------------------------------
-                        Com09.SetFocusToNextControl(this, pnlHd);
+                        Com09.SetFocusToNextControl(this, pnlHd, true, true, true);
                     }
 
                     PO_TargetCtl = null;
@@ -816,7 +816,7 @@ namespace MiteRio
                         //----------------------------------
                         // 共通ロジック
                         //----------------------------------
-                        Com09.SetFocusToNextControl(this, pnlHd);
+                        Com09.SetFocusToNextControl(this, pnlHd, true, true, true);
                     }
 
                     PO_TargetCtl = null;

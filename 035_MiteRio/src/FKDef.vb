@@ -1183,6 +1183,10 @@ Public Module FKDef
         Nasi = 9
         GyoSoto = 4
     End Enum
+    ''' <summary>税処理の状態: 未確(税処理区分 genmTaxProcFl がまだ決まっていない伝票。登録された伝票は必ずどれかを持つ)</summary>
+    Public Enum genmTaxProc
+        Mikaku = -1
+    End Enum
     ''' <summary>
     ''' The values are 0, 1 and -1, so each member's number equals the sign it names. Multiplying by
     ''' Minus negates, multiplying by Plus keeps the value, and multiplying by Nasi gives zero.
@@ -1775,6 +1779,7 @@ Public Module FKDef
     Public Enum genmZeiSansyutu
         Denpyo
         Gyou
+        TujyoWari       '通常割(一括税を最終行に)
     End Enum
     Public Enum genmZeidenFl
         NrmLine
@@ -1918,4 +1923,12 @@ Public Module FKDef
         Jisya = 0
         Tasya = 1
     End Enum
+    ''' <summary>会計連携(大臣仕訳)</summary>
+    Public Class KzFunction
+        ''' <summary>転記種類(C84_DAIJIN.TENKI_KBN): 売上(WF24_SIWAKE_URI)、仕入(WF24_SIWAKE_SIR)</summary>
+        Public Enum genmTenkiKbn
+            Uri = 1
+            Sir = 2
+        End Enum
+    End Class
 End Module

@@ -47,9 +47,9 @@ Partial Public Class FRM_C15_001
                     c1 = m_listKazeiUriCd
                 Case "KAZEI_SIR_CD"
                     c1 = m_listKazeiSirCd
-                Case "HIKAZEI_URI_CD"
+                Case "HIKZI_URI_CD"
                     c1 = m_listHikazeiUriCd
-                Case "HIKAZEI_SIR_CD"
+                Case "HIKZI_SIR_CD"
                     c1 = m_listHikazeiSirCd
                 Case "INP_TAN_KBN"
                     c1 = m_listInpTanKbn

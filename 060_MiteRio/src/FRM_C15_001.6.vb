@@ -99,7 +99,7 @@ Partial Public Class FRM_C15_001
             End If
             '仮払い仮受消費税端数調整部門Ｉ桁伝番
             If Trim(txtBUGYO_I_KETA_DENNO.Text) <> CStr(txtBUGYO_I_KETA_DENNO.Tag) Then
-                PO_KeyList.Add("BUGYO_I_KETA_DENNO")
+                PO_KeyList.Add("BUGYO_I_KETA_DEN_NO")
                 PO_ValList.Add(Trim(txtBUGYO_I_KETA_DENNO.Text))
                 PO_KaikeiOpeLog.Add(Me.lblTitleBUGYO_I_KETA_DENNO.Text + ": " + txtBUGYO_I_KETA_DENNO.Text)
             End If
@@ -275,7 +275,7 @@ Partial Public Class FRM_C15_001
                     W_ctrlNum = txtBUGYO_I_KETA_TORSK_CD
                     W_ctrlCap = lblBUGYO_I_KETA_TORSK_CD
                 Case Else
-                    W_keyNM = "BUGYO_I_KETA_DENNO"
+                    W_keyNM = "BUGYO_I_KETA_DEN_NO"
                     W_ctrlLbl = lblTitleBUGYO_I_KETA_DENNO
                     W_ctrlNum = txtBUGYO_I_KETA_DENNO
                     W_ctrlCap = lblBUGYO_I_KETA_DENNO

@@ -71,7 +71,7 @@ Partial Public Class FRM_C15_001
                                 strErrMsg = "決算月日を指定してください"
                                 lngErrRow = i : lngErrCol = 3
                                 GoTo ErrorConc
-                            ElseIf Not (CInt(Left(strKB_VAL_STR, 2)) >= 1 And CInt(Left(strKB_VAL_STR, 2)) <= 12) Then
+                            ElseIf Not (CInt(Strings.Left(strKB_VAL_STR, 2)) >= 1 And CInt(Strings.Left(strKB_VAL_STR, 2)) <= 12) Then
                                 strErrMsg = "決算月日はmmddの形式で指定してください。月部分は01～12が指定できます(例：1月15日の場合0115、3月末の場合0399）"
                                 lngErrRow = i : lngErrCol = 3
                                 GoTo ErrorConc
@@ -276,7 +276,7 @@ Partial Public Class FRM_C15_001
                     GoTo ErrorConc
                 Else
                     gcnnWebReportOp.m_logDir = FK01.gstrMyLogDirNm
-                    GetKeiyakuRecord(txtWEB_REPORT_OP_KeiyakuId.Text.Trim(), strErrMsg)
+                    lngRet = GetKeiyakuRecord(txtWEB_REPORT_OP_KeiyakuId.Text.Trim(), strErrMsg)
                     If lngRet < 0 OrElse lngRet = 15 Then
                         GoTo ErrorConc
                     End If

@@ -16,10 +16,9 @@ Partial Public Class FRM_C15_001
 
         ' Every list is cleared before it is filled, so calling this again rebuilds the lists
         ' instead of appending duplicate entries.
-        With MDL_C15_Main
 
             '内外税
-            With .m_listZeiSansyutu
+            With m_listZeiSansyutu
                 .Clear()
                 ListTmp.value = 0
                 ListTmp.nm = "一括税"
@@ -29,7 +28,7 @@ Partial Public Class FRM_C15_001
                 .Add(ListTmp)
             End With
 
-            With .m_listZeiKeisan
+            With m_listZeiKeisan
                 .Clear()
                 ListTmp.value = 0
                 ListTmp.nm = "請求(支払)時外税"
@@ -48,14 +47,14 @@ Partial Public Class FRM_C15_001
             End With
 
             '税コード
-            .m_listKazeiUriCd.Clear()
-            .m_listHikazeiUriCd.Clear()
-            .m_listKazeiSirCd.Clear()
-            .m_listHikazeiSirCd.Clear()
+            m_listKazeiUriCd.Clear()
+            m_listHikazeiUriCd.Clear()
+            m_listKazeiSirCd.Clear()
+            m_listHikazeiSirCd.Clear()
             Dim ListKazei As New List(Of CLS_M01_Kazei.gtypKazeiHd)
             ' The four tax-code lists are cleared above and refilled from the tax master on every
             ' call. If the master returns no rows, all four stay empty.
-            Call .m_clsKazei.GetMstLst(ListKazei, True, WHERE_STR, True)
+            Call m_clsKazei.GetMstLst(ListKazei, True, WHERE_STR, True)
             Dim intP As Integer
             For intP = 0 To ListKazei.Count - 1
                 ' ZEIBUN 1 fills the sales lists and 2 fills the purchase lists; rows with any
@@ -65,19 +64,19 @@ Partial Public Class FRM_C15_001
                     '売上区分・非課売上区分にセット
                     ListTmp.value = ListKazei(intP).KAZEI
                     ListTmp.nm = ListKazei(intP).KAZEI_RM
-                    .m_listKazeiUriCd.Add(ListTmp)
-                    .m_listHikazeiUriCd.Add(ListTmp)
+                    m_listKazeiUriCd.Add(ListTmp)
+                    m_listHikazeiUriCd.Add(ListTmp)
                 ElseIf ListKazei(intP).ZEIBUN = 2 Then
                     '仕入区分・非課仕入区分にセット
                     ListTmp.value = ListKazei(intP).KAZEI
                     ListTmp.nm = ListKazei(intP).KAZEI_RM
-                    .m_listKazeiSirCd.Add(ListTmp)
-                    .m_listHikazeiSirCd.Add(ListTmp)
+                    m_listKazeiSirCd.Add(ListTmp)
+                    m_listHikazeiSirCd.Add(ListTmp)
                 End If
             Next
 
             '入力担当者区分
-            With .m_listInpTanKbn
+            With m_listInpTanKbn
                 .Clear()
                 ListTmp.value = 0
                 ListTmp.nm = "マスター設定担当者"
@@ -88,7 +87,7 @@ Partial Public Class FRM_C15_001
             End With
 
             '伝票検索初期年月日
-            With .m_listDenSearchDefaultYmd
+            With m_listDenSearchDefaultYmd
                 .Clear()
                 ' Stored as a signed month offset: "-2" is two months before, matching its label.
                 ListTmp.value = "-1"
@@ -103,7 +102,7 @@ Partial Public Class FRM_C15_001
             End With
 
             '有効在庫
-            With .m_listYukoZaikoKbn
+            With m_listYukoZaikoKbn
                 .Clear()
                 ListTmp.value = 0
                 ListTmp.nm = "含まない"
@@ -114,7 +113,7 @@ Partial Public Class FRM_C15_001
             End With
 
             '得意先品単価区分
-            With .m_listTokhinTankaKbn
+            With m_listTokhinTankaKbn
                 .Clear()
                 ListTmp.value = 0
                 ListTmp.nm = "使用しない"
@@ -128,7 +127,7 @@ Partial Public Class FRM_C15_001
             End With
 
             '仕入先品単価区分
-            With .m_listSirhinTankaKbn
+            With m_listSirhinTankaKbn
                 .Clear()
                 ListTmp.value = 0
                 ListTmp.nm = "使用しない"
@@ -139,7 +138,7 @@ Partial Public Class FRM_C15_001
             End With
 
             '棚卸原価方式
-            With .m_listTanaHou
+            With m_listTanaHou
                 .Clear()
                 ListTmp.value = 0
                 ListTmp.nm = "標準原価"
@@ -158,7 +157,7 @@ Partial Public Class FRM_C15_001
             End With
 
             '出荷を含む最終仕入単価
-            With .m_listCalcLastSirTnk
+            With m_listCalcLastSirTnk
                 .Clear()
                 ListTmp.value = 0
                 ListTmp.nm = "明細入力単価"
@@ -169,7 +168,7 @@ Partial Public Class FRM_C15_001
             End With
 
             '原価管理方式
-            With .m_listGenkaHou
+            With m_listGenkaHou
                 .Clear()
                 ListTmp.value = 0
                 ListTmp.nm = "標準原価"
@@ -186,7 +185,7 @@ Partial Public Class FRM_C15_001
             End With
 
             '在庫管理基準日
-            With .m_listZaikoKjn
+            With m_listZaikoKjn
                 .Clear()
                 ListTmp.value = 0
                 ListTmp.nm = "伝票発行日"
@@ -197,7 +196,7 @@ Partial Public Class FRM_C15_001
             End With
 
             'ロット要否
-            With .m_listLotYouhi
+            With m_listLotYouhi
                 .Clear()
                 ListTmp.value = 0
                 ListTmp.nm = "不要"
@@ -208,7 +207,7 @@ Partial Public Class FRM_C15_001
             End With
 
             '売上入力初期表示事業所区分
-            With .m_listKnskInitJigyou
+            With m_listKnskInitJigyou
                 .Clear()
                 ListTmp.value = 0
                 ListTmp.nm = "絞り込みなし"
@@ -220,7 +219,7 @@ Partial Public Class FRM_C15_001
 
 
             '売上入力初期表示区分
-            With .m_listKnskInitUriNounyu
+            With m_listKnskInitUriNounyu
                 .Clear()
                 ListTmp.value = 0
                 ListTmp.nm = "絞り込みなし"
@@ -234,7 +233,7 @@ Partial Public Class FRM_C15_001
             End With
 
             '売上商品初期表示区分
-            With .m_listKnskInitUriHin
+            With m_listKnskInitUriHin
                 .Clear()
                 ListTmp.value = 0
                 ListTmp.nm = "絞り込みなし"
@@ -248,7 +247,7 @@ Partial Public Class FRM_C15_001
             End With
 
             '仕入入力直送初期表示区分
-            With .m_listKnskInitSirChokuso
+            With m_listKnskInitSirChokuso
                 .Clear()
                 ListTmp.value = 0
                 ListTmp.nm = "絞り込みなし"
@@ -262,7 +261,7 @@ Partial Public Class FRM_C15_001
             End With
 
             '仕入商品初期表示区分
-            With .m_listKnskInitSirHin
+            With m_listKnskInitSirHin
                 .Clear()
                 ListTmp.value = 0
                 ListTmp.nm = "絞り込みなし"
@@ -276,7 +275,7 @@ Partial Public Class FRM_C15_001
             End With
 
             '小数点以下桁数
-            With .m_listSyosuKeta
+            With m_listSyosuKeta
                 .Clear()
                 ' Code and label are the same digit, so choosing "3" stores "3" as the number of
                 ' decimal places.
@@ -298,7 +297,7 @@ Partial Public Class FRM_C15_001
             End With
 
             '修整する/しない
-            With .m_listSuruSinai
+            With m_listSuruSinai
                 .Clear()
                 ListTmp.value = "0"
                 ListTmp.nm = "しない"
@@ -309,7 +308,7 @@ Partial Public Class FRM_C15_001
             End With
 
             '３分類チェック区分
-            With .m_listCheck3Type
+            With m_listCheck3Type
                 .Clear()
                 ListTmp.value = 0
                 ListTmp.nm = "しない"
@@ -323,7 +322,7 @@ Partial Public Class FRM_C15_001
             End With
 
             '丸め計算方式
-            With .m_listMarumeKeiHou
+            With m_listMarumeKeiHou
                 .Clear()
                 ListTmp.value = "0"
                 ListTmp.nm = "四捨五入"
@@ -334,7 +333,7 @@ Partial Public Class FRM_C15_001
             End With
 
             '入出金明細帳票のフォーマット
-            With .m_listFbNyukinFormat
+            With m_listFbNyukinFormat
                 .Clear()
                 ListTmp.value = 0
                 ListTmp.nm = "入出金明細"
@@ -345,7 +344,7 @@ Partial Public Class FRM_C15_001
             End With
 
             '入出金検索コンボの検索項目
-            With .m_listFbNyukinSearch
+            With m_listFbNyukinSearch
                 .Clear()
                 ListTmp.value = 0
                 ListTmp.nm = "振込依頼人名"
@@ -354,7 +353,6 @@ Partial Public Class FRM_C15_001
                 ListTmp.nm = "口座情報"
                 .Add(ListTmp)
             End With
-        End With
     End Sub
 
     ''' <summary>

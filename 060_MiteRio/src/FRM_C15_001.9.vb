@@ -54,9 +54,9 @@ Partial Public Class FRM_C15_001
                         .Cells(PI_Row, 3).Text = GetValListNm(m_listKazeiUriCd, PI_UnyoVal)
                     Case "KAZEI_SIR_CD" '課税仕入科目CD
                         .Cells(PI_Row, 3).Text = GetValListNm(m_listKazeiSirCd, PI_UnyoVal)
-                    Case "HIKAZEI_URI_CD" '非課税売上科目CD
+                    Case "HIKZI_URI_CD" '非課税売上科目CD
                         .Cells(PI_Row, 3).Text = GetValListNm(m_listHikazeiUriCd, PI_UnyoVal)
-                    Case "HIKAZEI_SIR_CD" '非課税仕入科目CD
+                    Case "HIKZI_SIR_CD" '非課税仕入科目CD
                         .Cells(PI_Row, 3).Text = GetValListNm(m_listHikazeiSirCd, PI_UnyoVal)
 
                     Case "INP_TAN_KBN"   '入力単位区分

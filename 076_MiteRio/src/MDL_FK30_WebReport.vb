@@ -50,6 +50,13 @@ Public Module MDL_FK30_WebReport
 
     Public m_PgTableInfo As typPgTableInfo
 
+    ''' <summary>WebReport のファイル保存先(ストレージ利用者)</summary>
+    Public Structure typWRAzureInfo
+        Dim ST_USER As String
+    End Structure
+
+    Public m_WRAzureInfo As typWRAzureInfo
+
     ''' <summary>WebReport DB 接続</summary>
     Public gcnnWReport As Com01 = Nothing
 
@@ -136,6 +143,13 @@ Public Module MDL_FK30_WebReport
 
     Public Function ChoboRecordCheck(ByVal PI_TKbn As String, ByVal PI_TorihikiskCd As String, ByVal PI_PgId As String, ByVal PI_DataNo As String,
                                      ByVal PI_PgNm As String, ByVal PI_Inpman As String, ByRef PO_ErrMsg As String, ByVal PI_Mode As Integer) As Integer
+        Return WRNotConnected(PO_ErrMsg)
+    End Function
+
+    ''' <summary>帳簿に登録したファイルの情報</summary>
+    Public Function GetWRChoboInfo(ByVal PI_TKbn As String, ByVal PI_TorihikiskCd As String, ByVal PI_PgId As String, ByVal PI_DataNo As String,
+                                   ByVal PI_PgNm As String, ByRef PO_Ds As DataSet, ByRef PO_ErrMsg As String,
+                                   ByVal PI_Opt1 As String, ByVal PI_Opt2 As String) As Integer
         Return WRNotConnected(PO_ErrMsg)
     End Function
 

@@ -337,7 +337,7 @@ Module MDL_LU02_001
             FieldList.Add("NB.KIN")
             '消込残がある場合
             If m_curJoken.JokenNm = "消込残合計表" Then
-                FieldList.Add("IsNull(KESI.SHA_KIN - KESI.KESI_KIN, 0) AS KESI_ZAN")
+                FieldList.Add("IsNull(KESI.NYUKN_KIN - KESI.KESI_KIN, 0) AS KESI_ZAN")
             End If
             'ヘッダー選択項目
             For idx = 0 To m_curJoken.Hyoji_1.Count - 1

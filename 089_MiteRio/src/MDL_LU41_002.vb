@@ -422,7 +422,7 @@ Module MDL_LU41_002
                                                             " BK.BUKA_CD = TOUNEN.GRP_CD AND " & _
                                                             "BK.KAISYA_CD = '" & SqlStr(gstrKaiCd) & "' ")
                     If m_Joken.JigyouCd <> "" Then
-                        L_sql.Replace("##抜粋条件", " UH.JIGYO_CD = '" & SqlStr(m_Joken.JigyouCd) & "' AND ")
+                        L_sql.Replace("##抜粋条件", " UH.JIGYOU_CD = '" & SqlStr(m_Joken.JigyouCd) & "' AND ")
                     Else
                         L_sql.Replace("##抜粋条件", "")
                     End If
@@ -687,7 +687,7 @@ Module MDL_LU41_002
                     L_sql.Replace("##売上データ追加結合テーブル", " ")
                     L_sql.Replace("##グループ化コード", " UH.BUKA_CD ")
                     If m_Joken.JigyouCd <> "" Then
-                        L_sql.Replace("##抜粋条件", " UH.JIGYO_CD = '" & SqlStr(m_Joken.JigyouCd) & "' AND ")
+                        L_sql.Replace("##抜粋条件", " UH.JIGYOU_CD = '" & SqlStr(m_Joken.JigyouCd) & "' AND ")
                     Else
                         L_sql.Replace("##抜粋条件", "")
                     End If
@@ -803,7 +803,7 @@ Module MDL_LU41_002
                 Case SyukeiTaisyo.Buka      '部課
                     L_sql.Replace("##売上データ追加結合テーブル", " ")
                     If m_Joken.JigyouCd <> "" Then
-                        L_sql.Replace("##抜粋条件", " UH.JIGYO_CD = '" & SqlStr(m_Joken.JigyouCd) & "' AND ")
+                        L_sql.Replace("##抜粋条件", " UH.JIGYOU_CD = '" & SqlStr(m_Joken.JigyouCd) & "' AND ")
                     Else
                         L_sql.Replace("##抜粋条件", "")
                     End If

@@ -154,7 +154,7 @@ Partial Public Class FRM_LU42_002
             ' there. Exit Sub still runs Finally, but ErrMsg is empty, so no message appears.
             If l_cVwTxt.ReadOnly = True Then Exit Sub    'ReadOnly時は処理とばし
 
-            Dim SELECT_DATA As New List(Of FK03Jyu.gtypFK03Jyu)
+            Dim SELECT_DATA As New List(Of OrderLookup.OrderRecord)
 
             Select Case e.KeyCode
                 Case Keys.Space, Keys.F4
@@ -162,7 +162,7 @@ Partial Public Class FRM_LU42_002
                     ' The first selected row is read only when ShowSansyo returns 0. If that
                     ' result ever came with an empty list, the index error would be caught and
                     ' shown as a message.
-                    If FK03Jyu.ShowSansyo(Me, SELECT_DATA, FK03Jyu.genmFK03InitialCond_SyukkaFl.Any, False, False, FK03Jyu.genmFK03JyuInitialCond_LogData.OutOfUse, False) = 0 Then
+                    If OrderLookup.ShowSansyo(Me, SELECT_DATA, OrderLookup.genmFK03InitialCond_SyukkaFl.Any, False, False, OrderLookup.genmFK03JyuInitialCond_LogData.OutOfUse, False) = 0 Then
                         l_cVwTxt.Text = SELECT_DATA(0).JYU_NO
                     End If
             End Select

@@ -774,14 +774,14 @@ Partial Module MDL_LU42_001
                 ' A fully shipped line and a line with SUR = 0 both give 0, which also avoids
                 ' dividing by zero. SUMI comes from MakeSql_JoinTbl_UriSumi and is NULL when
                 ' nothing has shipped.
-                Sql = Sql & " (CASE WHEN B.SYUKKA_FL = " & FKDef.genmSyukka.Sumi & _
+                Sql = Sql & " (CASE WHEN B.SYUKKA_FL = " & FKDef.genmSyukkaFl.All & _
                        " THEN 0 ELSE (CASE WHEN B.SUR = 0 THEN 0 ELSE " & _
                        " (B.ZEIOFF * (B.SUR - IsNull(SUMI.INSU, 0)) / B.SUR) END) END) "
             Case "受注残数量"
                 ' Remaining quantity counts only lines with code 410 or 420: INSU minus the
                 ' shipped quantity, or 0 once the line is flagged shipped.
                 Sql = Sql & " (CASE WHEN B.DENKU_CD IN ('410','420') THEN " & _
-                        "(CASE WHEN B.SYUKKA_FL = " & FKDef.genmSyukka.Sumi & " THEN 0 " & _
+                        "(CASE WHEN B.SYUKKA_FL = " & FKDef.genmSyukkaFl.All & " THEN 0 " & _
                         "ELSE (B.INSU - IsNull(SUMI.INSU, 0)) END) " & _
                         "ELSE 0 END) "
         End Select
@@ -928,12 +928,12 @@ Partial Module MDL_LU42_001
             Case "発注残金額"
                 ' Uses NYUUKA_FL and the received quantity in SUMI from MakeSql_JoinTbl_SirSumi,
                 ' with the same proportional rule as the order remainder.
-                Sql = Sql & " (CASE WHEN B.NYUUKA_FL = " & FKDef.genmNyukka.Sumi & _
+                Sql = Sql & " (CASE WHEN B.NYUUKA_FL = " & FKDef.genmNyuukaFl.All & _
                         " THEN 0 ELSE (CASE WHEN B.SUR = 0 THEN 0 ELSE " & _
                         " (B.ZEIOFF * (B.SUR - IsNull(SUMI.INSU, 0)) / B.SUR) END) END) "
             Case "発注残数量"
                 Sql = Sql & " (CASE WHEN B.DENKU_CD IN ('010','020') THEN " & _
-                        "(CASE WHEN B.NYUUKA_FL = " & FKDef.genmNyukka.Sumi & " THEN 0 " & _
+                        "(CASE WHEN B.NYUUKA_FL = " & FKDef.genmNyuukaFl.All & " THEN 0 " & _
                         "ELSE (B.INSU - IsNull(SUMI.INSU, 0)) END) " & _
                         "ELSE 0 END) "
         End Select
@@ -1253,7 +1253,7 @@ Partial Module MDL_LU42_001
         Sql.AppendLine(" WHERE ")
         ' Lines flagged shipped are left out because the remainder columns already return 0 for
         ' them.
-        Sql.AppendLine("  B.SYUKKA_FL <> " & FKDef.genmSyukka.Sumi & " AND ")
+        Sql.AppendLine("  B.SYUKKA_FL <> " & FKDef.genmSyukkaFl.All & " AND ")
         Sql.AppendLine("  B.KAISYA_CD = '" & gstrKaiCd & "' ")
         Sql.AppendLine(" GROUP BY B.JDATA_NO, B.JMEI_SEQ ")
         Sql.AppendLine(") AS SUMI ON ")
@@ -1275,7 +1275,7 @@ Partial Module MDL_LU42_001
         Sql.AppendLine("  B.HDATA_NO = RI.HDATA_NO AND B.HMEI_SEQ = RI.HMEI_SEQ AND ")
         Sql.AppendLine("  RI.KAISYA_CD = '" & gstrKaiCd & "' ")
         Sql.AppendLine(" WHERE ")
-        Sql.AppendLine("  B.NYUUKA_FL <> " & FKDef.genmNyukka.Sumi & " AND ")
+        Sql.AppendLine("  B.NYUUKA_FL <> " & FKDef.genmNyuukaFl.All & " AND ")
         Sql.AppendLine("  B.KAISYA_CD = '" & gstrKaiCd & "' ")
         Sql.AppendLine(" GROUP BY B.HDATA_NO, B.HMEI_SEQ ")
         Sql.AppendLine(") AS SUMI ON ")

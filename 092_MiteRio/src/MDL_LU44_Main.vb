@@ -105,7 +105,7 @@ Module MDL_LU44_Main
 
             ' 初期処理(取引データ使用)
             FK01.gstrPgID = C_PG_ID
-            If FK01.FK01_Initialize(True, strExeptionString) <> RetCode.OK Then
+            If FK01.FK01_Initialize(True, strExeptionString) <> Com01Def.Com01Err.Ok Then
                 ' エラーメッセージがある場合、メッセージを表示する（暫定）
                 Exit Sub
             End If

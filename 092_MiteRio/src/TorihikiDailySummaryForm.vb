@@ -1827,7 +1827,7 @@ lbl_Denku_3:
                             ' Sales and purchases count only slips with KEIJO_FL = 1; receipts,
                             ' payments and stock movements have no such filter.
                             .AppendLine(" D11.KEIJO_FL = " & 1 & " AND ")
-                            If txtDenYmd_F.Text <> "" Then
+                            If MDL_LU44_Main.m_Joken.DenYmdFr <> "" Then
                                 .AppendLine(" D11.DEN_YMD >='" & EscapeSql(MDL_LU44_Main.m_Joken.DenYmdFr) & "' AND ")
                             End If
                             If MDL_LU44_Main.m_Joken.DenYmdTo <> "" Then
@@ -2341,7 +2341,6 @@ lbl_Denku_3:
 
                     End Select
 
-lbl_MakeSqlWK_KIN_Next:
 
                     ' The single-code filter above keeps GROUP BY to at most one row, as the
                     ' scalar subquery in SET requires.
@@ -2427,6 +2426,7 @@ lbl_MakeSqlWK_KIN_Next:
 
                     End If
 
+lbl_MakeSqlWK_KIN_Next:
                 Next cntr
             End With
 lbl_MakeSqlWK_KIN_End:
@@ -3028,7 +3028,6 @@ lbl_MakeSqlWK_KIN_End:
 
                     End Select
 
-lbl_MakeSqlWK_ZEI_Next:
 
                     ' No GROUP BY here, unlike MakeSqlWK_KIN: grouping an IN list by code would
                     ' return several rows to the scalar subquery.
@@ -3088,6 +3087,7 @@ lbl_MakeSqlWK_ZEI_Next:
 
                     End If
 
+lbl_MakeSqlWK_ZEI_Next:
                 Next cntr
             End With
 lbl_MakeSqlWK_ZEI_End:

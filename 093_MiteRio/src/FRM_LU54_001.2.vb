@@ -85,9 +85,9 @@ Partial Public Class FRM_LU54_001
             Call ReadIni()
 
             ' This runs after ReadIni, so its setting wins for the lot checkbox: hidden and
-            ' unchecked when gunyLOT_YOUHI is JoSys.YOU, otherwise visible.
+            ' unchecked when gunyLOT_YOUHI is genmLotYouhi.Need, otherwise visible.
             chkHyoji_LotNo.Visible = False
-            If gunyLOT_YOUHI = JoSys.YOU Then
+            If gunyLOT_YOUHI = FKDef.genmLotYouhi.Need Then
                 chkHyoji_LotNo.Checked = False
             Else
                 chkHyoji_LotNo.Visible = True

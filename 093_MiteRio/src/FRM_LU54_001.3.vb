@@ -73,7 +73,7 @@ Partial Public Class FRM_LU54_001
             ' DoEvents lets the cancel button on m_frmSyori be clicked between steps. A cancel
             ' returns -255 with a message.
             m_frmSyori.CountUp(1)
-            Application.DoEvents()
+            System.Windows.Forms.Application.DoEvents()
             If m_frmSyori.CancelClicked = True Then
                 strMsg = "処理を中止しました。"
                 Exit Function
@@ -164,7 +164,7 @@ Partial Public Class FRM_LU54_001
                     End If
             End Select
             m_frmSyori.CountUp(1)
-            Application.DoEvents()
+            System.Windows.Forms.Application.DoEvents()
             If m_frmSyori.CancelClicked = True Then
                 strMsg = "処理を中止しました。"
                 Exit Function
@@ -247,7 +247,7 @@ Partial Public Class FRM_LU54_001
             m_ds.Tables.Add(dtMotoMoto)
 
             m_frmSyori.CountUp(1)
-            Application.DoEvents()
+            System.Windows.Forms.Application.DoEvents()
             If m_frmSyori.CancelClicked = True Then
                 strMsg = "処理を中止しました。"
                 Exit Function
@@ -555,7 +555,7 @@ Partial Public Class FRM_LU54_001
 
                     ' 経過表示
                     m_frmSyori.CountUp(2)
-                    Application.DoEvents()
+                    System.Windows.Forms.Application.DoEvents()
                     If m_frmSyori.CancelClicked = True Then
                         strMsg = "処理を中止しました。"
                         Exit Function

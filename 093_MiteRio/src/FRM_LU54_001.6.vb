@@ -64,20 +64,20 @@ Partial Public Class FRM_LU54_001
         ' does nothing.
         Case radJyu.Checked
 
-          Dim t_typItems As List(Of FK03Jyu.gtypFK03Jyu) '// 商品返却用
+          Dim t_typItems As List(Of OrderLookup.OrderRecord) '// 商品返却用
 
-          t_typItems = New List(Of FK03Jyu.gtypFK03Jyu)
+          t_typItems = New List(Of OrderLookup.OrderRecord)
 
 
           Select Case e.KeyCode
             Case Keys.Space, Keys.F4
               e.Handled = True
-              FK03Jyu.EndSansyo()
-              If FK03Jyu.ShowSansyo(Me, t_typItems,
-                                    FK03Jyu.genmFK03InitialCond_SyukkaFl.Any,
+              OrderLookup.EndSansyo()
+              If OrderLookup.ShowSansyo(Me, t_typItems,
+                                    OrderLookup.genmFK03InitialCond_SyukkaFl.Any,
                                     False,
                                     False,
-                                    FK03Jyu.genmFK03JyuInitialCond_LogData.OutOfUse,
+                                    OrderLookup.genmFK03JyuInitialCond_LogData.OutOfUse,
                                     False) = 0 Then
 
                 ' Only the first returned item is used. A 0 return is taken to mean the list holds

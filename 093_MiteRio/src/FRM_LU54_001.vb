@@ -44,28 +44,28 @@ Partial Public Class FRM_LU54_001
     ''' the ID and the executable stay matched.
     ''' </summary>
     Private Const C_JYU_PGID As String = "D06"
-    Private Const C_JYU_EXENAME As String = "SeldaFen_D06.exe"
+    Private Const C_JYU_EXENAME As String = "FkHb_D06.exe"
 
     Private Const C_URI_PGID As String = "D11"
-    Private Const C_URI_EXENAME As String = "SeldaFen_D11.exe"
+    Private Const C_URI_EXENAME As String = "FkHb_D11.exe"
 
     Private Const C_HTU_PGID As String = "D21"
-    Private Const C_HTU_EXENAME As String = "SeldaFen_D21.exe"
+    Private Const C_HTU_EXENAME As String = "FkHb_D21.exe"
 
     Private Const C_SIR_PGID As String = "D31"
-    Private Const C_SIR_EXENAME As String = "SeldaFen_D31.exe"
+    Private Const C_SIR_EXENAME As String = "FkHb_D31.exe"
 
     Private Const C_NSK_PGID As String = "D41"
-    Private Const C_NSK_EXENAME As String = "SeldaFen_D41.exe"
+    Private Const C_NSK_EXENAME As String = "FkHb_D41.exe"
 
     Private Const C_PRD_PGID As String = "D61"
-    Private Const C_PRD_EXENAME As String = "SeldaFen_D61.exe"
+    Private Const C_PRD_EXENAME As String = "FkHb_D61.exe"
 
     Private Const C_CUT_PGID As String = "D63"
-    Private Const C_CUT_EXENAME As String = "SeldaFen_D63.exe"
+    Private Const C_CUT_EXENAME As String = "FkHb_D63.exe"
 
     Private Const C_KAKOU_PGID As String = "D65"
-    Private Const C_KAKOU_EXENAME As String = "SeldaFen_D65.exe"
+    Private Const C_KAKOU_EXENAME As String = "FkHb_D65.exe"
 #End Region
 
     '帳票関連

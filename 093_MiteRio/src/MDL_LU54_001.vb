@@ -1206,7 +1206,7 @@ Module MDL_LU54_001
 
             ' This exclusion is always added, so m_JokenSql is never empty after this routine. A
             ' WHERE clause built from it always needs the closing condition.
-            m_JokenSql.AppendLine(" DN.ZEIDEN_FL <> " & DenpyoKbn.ZeiDenpyo & " AND ")
+            m_JokenSql.AppendLine(" DN.ZEIDEN_FL <> " & FKDef.genmZeidenFl.ZeiLine & " AND ")
 
             Select Case .Tyohyo
 
@@ -1344,15 +1344,15 @@ Module MDL_LU54_001
                 Select Case .Tyohyo
                     Case TaisyoSyu.Htu
                         ' Open quantity is the ordered quantity less the summed receipts, and 0
-                        ' once NYUUKA_FL equals DB1_Flag.TORI. Example: SUR 100 with receipts of
+                        ' once NYUUKA_FL equals genmNyuukaFl.All. Example: SUR 100 with receipts of
                         ' 30 and 20 gives 50. With no receipt rows the ISNULL makes it 100.
-                        mP_Sql.AppendLine(" (CASE WHEN B.NYUUKA_FL = " & DB1_Flag.TORI & " THEN 0 ")
+                        mP_Sql.AppendLine(" (CASE WHEN B.NYUUKA_FL = " & FKDef.genmNyuukaFl.All & " THEN 0 ")
                         mP_Sql.AppendLine("       ELSE (B.SUR - ISNULL(RIREKI.SUMI_SUR, 0)) END) AS ZAN_SUR, ")
                     Case TaisyoSyu.Jyu
                         ' Open quantity is the ordered quantity less the summed URI_SUR of its
-                        ' shipments, and 0 once SYUKKA_FL equals DB1_Flag.TORI. Example: SUR 40
+                        ' shipments, and 0 once SYUKKA_FL equals genmSyukkaFl.All. Example: SUR 40
                         ' with shipments of 15 and 5 gives 20. With no shipment rows it stays 40.
-                        mP_Sql.AppendLine(" (CASE WHEN B.SYUKKA_FL = " & DB1_Flag.TORI & " THEN 0 ")
+                        mP_Sql.AppendLine(" (CASE WHEN B.SYUKKA_FL = " & FKDef.genmSyukkaFl.All & " THEN 0 ")
                         mP_Sql.AppendLine("       ELSE (B.SUR - ISNULL(RIREKI.SUMI_SUR, 0)) END) AS ZAN_SUR, ")
                     ' Sales and purchases carry no open quantity, so the column is kept only to
                     ' give every base type the same result shape.

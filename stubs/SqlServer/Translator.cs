@@ -38,6 +38,7 @@ public sealed class Translator
 {
     readonly ISchema _schema;
     Dictionary<string, string> _aliases = new();   // alias/table (lower) -> table (lower)
+    Dictionary<string, List<string>> _aliasTables = new();   // alias (lower) -> every table it names in the statement (UNION branches)
     Stmt _cur;
 
     public Translator(ISchema schema) { _schema = schema; }
@@ -166,6 +167,7 @@ public sealed class Translator
         _cur = new Stmt();
         PreClean(s);
         _aliases = new Dictionary<string, string>();
+        _aliasTables = new Dictionary<string, List<string>>();
         BuildAliases(s);
         CollectHints(s);
         var st = _cur;
@@ -278,7 +280,11 @@ public sealed class Translator
             int j = i + 1;
             if (j < s.Count && s[j].Is("AS")) j++;
             if (j < s.Count && s[j].IsName && !Keywords.Contains(s[j].Text) && !(j + 1 < s.Count && s[j + 1].IsOp(".")))
+            {
                 _aliases[AsciiLower(s[j].Text)] = tbl;
+                if (!_aliasTables.TryGetValue(AsciiLower(s[j].Text), out var all)) _aliasTables[AsciiLower(s[j].Text)] = all = new List<string>();
+                all.Add(tbl);
+            }
         }
     }
 
@@ -379,7 +385,8 @@ public sealed class Translator
         return (st, en);
     }
 
-    /// <summary>UNION branches: SQL Server converts '' to 0 / 1900-01-01 and numbers to datetime where another branch has that type.</summary>
+    /// <summary>UNION branches: SQL Server converts '' to 0 / 1900-01-01 and numbers to datetime where another branch has that type;
+    /// a NULL takes the other branches' type (PostgreSQL would make it text before it meets them).</summary>
     void HarmonizeUnion(List<List<Node>> blocks)
     {
         blocks = blocks.Select(b => b.Count == 1 && b[0].Kind == TK.Group && b[0].Items.Count > 0 && b[0].Items[0].Is("SELECT") && !b[0].Items.Exists(IsSetOp) ? b[0].Items : b).ToList();
@@ -393,7 +400,7 @@ public sealed class Translator
                 if (c >= ranges[b].Count) continue;
                 var (es, ee) = ItemExpr(blocks[b], ranges[b][c].Item1, ranges[b][c].Item2);
                 var e = blocks[b].GetRange(es, ee - es);
-                kinds[b] = e.Count == 1 && IsBlank(e[0]) ? 'z' : e.Count == 1 && e[0].Kind == TK.Num ? 'n' : e.Count == 1 && e[0].Kind == TK.Str ? 's' : ColumnRefKind(e);
+                kinds[b] = e.Count == 1 && e[0].Is("NULL") ? 'u' : e.Count == 1 && IsBlank(e[0]) ? 'z' : ExprKind(e);
             }
             bool hasN = kinds.Contains('n'), hasD = kinds.Contains('d');
             if (!hasN && !hasD) continue;
@@ -402,6 +409,7 @@ public sealed class Translator
                 if (c >= ranges[b].Count) continue;
                 var (es, ee) = ItemExpr(blocks[b], ranges[b][c].Item1, ranges[b][c].Item2);
                 if (kinds[b] == 'z') blocks[b][es] = hasD ? Node.Str("1900-01-01") : Node.Num("0");
+                else if (kinds[b] == 'u') blocks[b][es] = Node.Raw(hasD ? "CAST(NULL AS timestamp)" : "CAST(NULL AS numeric)");
                 else if (kinds[b] == 'n' && hasD && ee - es >= 1)
                 {
                     var e = blocks[b].GetRange(es, ee - es);
@@ -835,12 +843,34 @@ public sealed class Translator
         return '\0';
     }
 
+    /// <summary>Kind of a select item: a literal, a column, or the first THEN branch of a CASE that is one.</summary>
+    char ExprKind(List<Node> e)
+    {
+        if (e.Count == 1 && e[0].Kind == TK.Num) return 'n';
+        if (e.Count == 1 && e[0].Kind == TK.Str) return 's';
+        if (e.Count > 0 && e[0].Is("CASE"))
+        {
+            for (int i = e.FindIndex(n => n.Is("THEN")); i >= 0 && i < e.Count; i = e.FindIndex(i + 1, n => n.Is("THEN")))
+            {
+                int end = e.FindIndex(i + 1, n => n.Is("WHEN") || n.Is("ELSE") || n.Is("END"));
+                char k = end > i + 1 ? ExprKind(e.GetRange(i + 1, end - i - 1)) : '\0';
+                if (k != '\0') return k;
+            }
+            return '\0';
+        }
+        return ColumnRefKind(e);
+    }
+
     char ColumnKind(string qualifier, string col)
     {
         string c = AsciiLower(col);
         if (qualifier != null)
         {
-            return _aliases.TryGetValue(AsciiLower(qualifier), out var tbl) ? _schema.ColumnKind(tbl, c) : _schema.ColumnKind(null, c);
+            if (!_aliases.TryGetValue(AsciiLower(qualifier), out var tbl)) return _schema.ColumnKind(null, c);
+            char k = _schema.ColumnKind(tbl, c);
+            if (k == '\0' && _aliasTables.TryGetValue(AsciiLower(qualifier), out var all))
+                foreach (var other in all) if ((k = _schema.ColumnKind(other, c)) != '\0') break;
+            return k;
         }
         foreach (var tbl in _aliases.Values.Distinct())
         {

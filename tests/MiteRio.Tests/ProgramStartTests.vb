@@ -8,6 +8,29 @@ Public Class ProgramStartTests
 
     <Theory>
     <InlineData("M66")>
+    <InlineData("DL01")>
+    <InlineData("D15")>
+    <InlineData("C15")>
+    <InlineData("LU54")>
+    <InlineData("LU44")>
+    <InlineData("LZ21")>
+    <InlineData("F70")>
+    <InlineData("LU42")>
+    <InlineData("F33")>
+    <InlineData("D81")>
+    <InlineData("LU41")>
+    <InlineData("DR21")>
+    <InlineData("LU19")>
+    <InlineData("LS34")>
+    <InlineData("LU02")>
+    <InlineData("LS30")>
+    <InlineData("LU08")>
+    <InlineData("LS04")>
+    <InlineData("LU61")>
+    <InlineData("LS31")>
+    <InlineData("C01")>
+    <InlineData("M02")>
+    <InlineData("F24")>
     <InlineData("LZ14")>
     <InlineData("C11")>
     <InlineData("DR61")>

@@ -1,0 +1,91 @@
+// Part 029 (D81 支払入力): the program's start-up module. It starts the program as the VB programs
+// start theirs: one instance per install folder (mutex), FK01_Initialize with the four arguments
+// (company, staff, terminal id, terminal name), the main form FRM_D81_001, FK01_Finalize.
+// MDL_Main holds the copy settings (g_CopySetting) that the copy entry (SubModeCopyAdd_2) reads.
+using System;
+using System.Diagnostics;
+using System.IO;
+using System.Threading;
+using System.Windows.Forms;
+
+namespace MiteRio
+{
+    public static class MDL_D81_Main
+    {
+        public const string C_MSGBOX_TITLE = "支払入力";
+        public const string C_PG_ID = "D81";
+
+        private static Mutex m_mutex;
+
+        [STAThread]
+        public static void Main()
+        {
+            string msg = "";
+            bool owns = false;
+            try
+            {
+                string mutexName = (Path.GetDirectoryName(Application.ExecutablePath) + Path.GetFileNameWithoutExtension(Application.ExecutablePath) + ".exe").Replace("\\", "");
+                m_mutex = new Mutex(false, mutexName);
+                if (!m_mutex.WaitOne(0, false))
+                {
+                    MessageBox.Show("このアプリケーションを複数起動することはできません", C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+                    return;
+                }
+                owns = true;
+
+                Application.EnableVisualStyles();
+                Application.SetCompatibleTextRenderingDefault(false);
+
+                FK01.gstrPgID = C_PG_ID;
+                if (FK01.FK01_Initialize(true, ref msg) != 0)
+                {
+                    return;
+                }
+
+                FK01.FK01_WriteOpeLog("起動", "");
+
+                using (var f = new FRM_D81_001())
+                {
+                    if (f.DialogResult != DialogResult.Abort)
+                    {
+                        Application.Run(f);
+                    }
+                }
+
+                FK01.FK01_Finalize();
+            }
+            catch (Exception ex)
+            {
+                msg = ex.Message + "\r\n\r\n" + new StackTrace().GetFrame(0).GetMethod().ToString();
+            }
+            finally
+            {
+                if (msg != "")
+                {
+                    MessageBox.Show(msg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+                }
+                if (owns)
+                {
+                    m_mutex.ReleaseMutex();
+                }
+            }
+        }
+    }
+
+    /// <summary>支払入力の共通変数（複写登録の設定）</summary>
+    public static class MDL_Main
+    {
+        public struct typCopySetting
+        {
+            public int Old_DATA_NO;
+            public string Old_SIRSK_CD;
+            public string Old_SIRSK_NM1;
+            public string Old_SIRSK_NM2;
+            public string New_SIRSK_CD;
+            public string New_SIRSK_NM1;
+            public string New_SIRSK_NM2;
+        }
+
+        public static typCopySetting g_CopySetting;
+    }
+}
