@@ -22,7 +22,7 @@ Partial Public Class FRM_LZ15_001
         Dim MsgTitle As String = ""
         ' This stays RTN_FATALERR unless the end of the Try is reached, so every Exit Try returns
         ' failure.
-        Dim MyFuncRet As Integer = Com.RTN_FATALERR
+        Dim MyFuncRet As Integer = Com01Def.RtnCode.RTN_ERR
         Try
             spdMain.TabStripPlacement = FarPoint.Win.Spread.TabStripPlacement.Top 'シートの表示位置
             Call SpdComm.SetFocusIndicator(spdMain)                             'フォーカス設定
@@ -101,7 +101,7 @@ Partial Public Class FRM_LZ15_001
                 .RowCount = 0
             End With
 
-            MyFuncRet = Com.RTN_SUCCEED
+            MyFuncRet = Com01Def.RtnCode.RTN_OK
 
         Catch ex As Exception
             ' Frame 0 of a new StackTrace is this method itself, so the message names this method,
@@ -127,7 +127,7 @@ Partial Public Class FRM_LZ15_001
     '--------------------------------------------------------------------
     Private Function ShowDataTrace(PI_HInRmLotNo As String) As Integer
         Dim MsgTitle As String = ""
-        Dim MyFuncRet As Integer = Com.RTN_FATALERR
+        Dim MyFuncRet As Integer = Com01Def.RtnCode.RTN_ERR
 
         Dim Row As Integer
         Dim Str As String = ""
@@ -269,7 +269,7 @@ Partial Public Class FRM_LZ15_001
             ' Index 2 is the first sheet after the two templates. With a lot number, earlier
             ' sheets are kept, so this selects the oldest result sheet, not the one just added.
             spdMain.ActiveSheetIndex = 2
-            MyFuncRet = Com.RTN_SUCCEED
+            MyFuncRet = Com01Def.RtnCode.RTN_OK
 
         Catch ex As Exception
             Dim st As New StackTrace()
@@ -282,7 +282,7 @@ Partial Public Class FRM_LZ15_001
     End Function
     Private Function ShowDataTrace_FE() As Integer
         Dim MsgTitle As String = ""
-        Dim MyFuncRet As Integer = Com.RTN_FATALERR
+        Dim MyFuncRet As Integer = Com01Def.RtnCode.RTN_ERR
 
         Dim Row As Integer
 
@@ -367,7 +367,7 @@ Partial Public Class FRM_LZ15_001
             End If
 
             spdMain.ActiveSheetIndex = 2
-            MyFuncRet = Com.RTN_SUCCEED
+            MyFuncRet = Com01Def.RtnCode.RTN_OK
 
         Catch ex As Exception
             Dim st As New StackTrace()

@@ -128,7 +128,7 @@ Partial Public Class FRM_LZ15_001
                 Exit Try
             End If
 
-            m_frmSyori = New FRM_COM09_001(Me, True, "データ出力中")
+            m_frmSyori = New FRM_COM09_001(Me, True, New String() {"データ出力中"})
             m_frmSyori.SetBarValue(1, 0, 0)
 
             m_outPageCount = 0

@@ -80,17 +80,17 @@ Partial Public Class FRM_LZ15_001
     ''' together so the program ID and its executable stay matched.
     ''' </summary>
     Private Const C_URI_PGID As String = "D11"
-    Private Const C_URI_EXENAME As String = "SeldaFen_D11.exe"
+    Private Const C_URI_EXENAME As String = "FkHb_D11.exe"
     Private Const C_SIR_PGID As String = "D31"
-    Private Const C_SIR_EXENAME As String = "SeldaFen_D31.exe"
+    Private Const C_SIR_EXENAME As String = "FkHb_D31.exe"
     Private Const C_NSK_PGID As String = "D41"
-    Private Const C_NSK_EXENAME As String = "SeldaFen_D41.exe"
+    Private Const C_NSK_EXENAME As String = "FkHb_D41.exe"
     Private Const C_PRD_PGID As String = "D61"    '製品起票
-    Private Const C_PRD_EXENAME As String = "SeldaFen_D61.exe"
+    Private Const C_PRD_EXENAME As String = "FkHb_D61.exe"
     Private Const C_CUT_PGID As String = "D63"    'カット台帳   6/15追加 #139
-    Private Const C_CUT_EXENAME As String = "SeldaFen_D63.exe"
+    Private Const C_CUT_EXENAME As String = "FkHb_D63.exe"
     Private Const C_MAC_PGID As String = "D65"    '強度試験機
-    Private Const C_MAC_EXENAME As String = "SeldaFen_D65.exe"
+    Private Const C_MAC_EXENAME As String = "FkHb_D65.exe"
 
     '-------------------------------------------------------------------------------
     ' 定数

@@ -384,7 +384,7 @@ Module MDL_LZ15_001
                 ' gunyZAIKO_KJN. Only the lower bound is applied inside. The upper bound is
                 ' applied only to the slip date in the outer query.
                 If .LotRenban = 0 Then
-                    If gunyZAIKO_KJN = ZaikoKjn.Den Then
+                    If gunyZAIKO_KJN = FKDef.genmZaikoKjn.DenYmd Then
                         If .KikanFr <> "" Then
                             sql.AppendLine("R31.DEN_YMD >= '" & Replace(.KikanFr, "'", "''") & "' AND ")
                         End If
@@ -731,7 +731,7 @@ Module MDL_LZ15_001
                     sql.AppendLine("R31.SOUKO_CD = '" & Replace(.SoukoCd, "'", "''") & "' AND ")
                 End If
                 If .LotRenban = 0 Then
-                    If gunyZAIKO_KJN = ZaikoKjn.Den Then
+                    If gunyZAIKO_KJN = FKDef.genmZaikoKjn.DenYmd Then
                         If .KikanFr <> "" Then
                             sql.AppendLine("R31.DEN_YMD >= '" & Replace(.KikanFr, "'", "''") & "' AND ")
                         End If
@@ -1221,7 +1221,7 @@ Module MDL_LZ15_001
             strSQL.AppendLine(" R31.KAISYA_CD ='" & gstrKaiCd & "' ")
             strSQL.AppendLine(" ORDER BY ")
             ' Newest lot-in date first.
-            strSQL.AppendLine(" LOT_IN_YMD DESC  ")
+            strSQL.AppendLine(" R33.LOT_IN_YMD DESC  ")
 
             ds = New DataSet
             iCom01 = gcnnMain.ExecuteAdapter(strSQL.ToString, ds, "")

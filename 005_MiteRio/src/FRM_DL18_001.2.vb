@@ -5,10 +5,6 @@ Imports GrapeCity.Win.Editors
 
 Partial Public Class FRM_DL18_001
     Inherits MiteRio.FRM_COM01_001
-    ''' <summary>
-    ''' Also used as the caption of every error message box on this form.
-    ''' </summary>
-    Const C_XLS_SHEET_NM_SEI As String = ("請求書")
 
 #Region "コンポーネント"
 #End Region

@@ -24,6 +24,7 @@ Public Class FRM_DL18_002
     ''' the m_iniKey arrays, which the loops read from 0 to 1.
     ''' </summary>
     Private m_cboPrinter(1) As Ctl_GcColorCombo
+    Private m_chkInsatuOn(1) As Ctl_ColorCheck
     Public Sub New()
         ' この呼び出しは、Windows フォーム デザイナで必要です。
         InitializeComponent()

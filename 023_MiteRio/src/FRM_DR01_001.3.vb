@@ -462,11 +462,10 @@ Partial Public Class FRM_DR01_001
                 .ColCnt_All = 0
 
 
-                ' Assumes the displayed fields are fldId 0 through JUTYU_BIKOU and that GR_ID is
-                ' the last member. Adding a member anywhere else changes both counts and the array
-                ' size.
-                .FldCnt_Dsp = fldId.JUTYU_BIKOU + 1
-                .FldCnt_All = fldId.GR_ID + 1
+                ' The displayed fields are fldId 0 up to Count_Dsp; the fields from Count_Dsp up to
+                ' Count_All are hidden.
+                .FldCnt_Dsp = fldId.Count_Dsp
+                .FldCnt_All = fldId.Count_All
 
                 ReDim .Fld(.FldCnt_All - 1)
 
@@ -479,9 +478,9 @@ Partial Public Class FRM_DR01_001
             '-----------------------------------------------
             '   - fldId列挙体で定義している全項目分の設定を行う -
             Dim i As Integer
-            ' Every fldId value up to JUTYU_BIKOU needs its own Case below, or the function fails
+            ' Every displayed fldId value needs its own Case below, or the function fails
             ' through Case Else with the mismatch message.
-            For i = 0 To fldId.JUTYU_BIKOU
+            For i = 0 To fldId.Count_Dsp - 1
 
                 With m_SpdInfo.Fld(i)
                     .Initialize()
@@ -495,259 +494,223 @@ Partial Public Class FRM_DR01_001
                     .CanEditAsNewRow = False
 
                     Select Case i
-                        Case fldId.SELECTED
-
+                        Case fldId.LOSS_FL
                             .Retu = 0
                             .Dan = 0
-                            ' RowSpan 3 makes the cell cover all three tiers of the record.
                             .RowSpan = 3
                             .CellStyleNm = C_STYLENAME_CHK
                             .ValueAsNewRow = False
 
-                        Case fldId.GENSU_CNT
-
+                        Case fldId.CUT_KBN
                             .Retu = 1
                             .Dan = 0
                             .RowSpan = 3
                             .CellStyleNm = C_STYLENAME_TEXT_MID
-                            .ValueAsNewRow = 0
+                            .ValueAsNewRow = ""
 
-                        Case fldId.SHOUHIN_CD
-
+                        Case fldId.DENKU_RM
                             .Retu = 2
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.CHK_MIT_SUU
-
+                        Case fldId.JYU_SUMI_FL
                             .Retu = 2
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_CHK
                             .ValueAsNewRow = False
 
-                        Case fldId.SHOUHIN_NM
-
+                        Case fldId.HIN_CD
                             .Retu = 3
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.MIT_MEISAI_NM
+                        Case fldId.HIN_NM1
+                            .Retu = 4
+                            .Dan = 0
+                            .ColSpan = 6
+                            .CellStyleNm = C_STYLENAME_TEXT
+                            .ValueAsNewRow = ""
 
+                        Case fldId.KIKAKU
                             .Retu = 3
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.TOKUSHU_NOUHIN_CD_NM
-
-                            .Retu = 4
-                            .Dan = 0
-                            ' ColSpan 6 runs this cell across columns 4 to 9 on tier 0, above the
-                            ' size and tolerance cells on tiers 1 and 2.
-                            .ColSpan = 6
-                            .CellStyleNm = C_STYLENAME_TEXT
-                            .ValueAsNewRow = ""
-
-                        Case fldId.SUNPOU1
+                        Case fldId.SUNPOU_1
                             .Retu = 4
                             .Dan = 1
                             .ColSpan = 2
                             .CellStyleNm = C_STYLENAME_SUNPOU
                             .ValueAsNewRow = 0
 
-                        Case fldId.KOUSA1
-
+                        Case fldId.KOUSA_1_P
                             .Retu = 4
                             .Dan = 2
                             .CellStyleNm = C_STYLENAME_KOUSA
                             .ValueAsNewRow = 0
 
-                        Case fldId.KOUSA2
-
+                        Case fldId.KOUSA_1_N
                             .Retu = 5
                             .Dan = 2
                             .CellStyleNm = C_STYLENAME_KOUSA
                             .ValueAsNewRow = 0
 
-                        Case fldId.SUNPOU2
+                        Case fldId.SUNPOU_2
                             .Retu = 6
                             .Dan = 1
                             .ColSpan = 2
                             .CellStyleNm = C_STYLENAME_SUNPOU
                             .ValueAsNewRow = 0
 
-                        Case fldId.KOUSA3
-
+                        Case fldId.KOUSA_2_P
                             .Retu = 6
                             .Dan = 2
                             .CellStyleNm = C_STYLENAME_KOUSA
                             .ValueAsNewRow = 0
 
-                        Case fldId.KOUSA4
-
+                        Case fldId.KOUSA_2_N
                             .Retu = 7
                             .Dan = 2
                             .CellStyleNm = C_STYLENAME_KOUSA
                             .ValueAsNewRow = 0
 
-                        Case fldId.SUNPOU3
+                        Case fldId.SUNPOU_3
                             .Retu = 8
                             .Dan = 1
                             .ColSpan = 2
                             .CellStyleNm = C_STYLENAME_SUNPOU
                             .ValueAsNewRow = 0
 
-                        Case fldId.KOUSA5
-
+                        Case fldId.KOUSA_3_P
                             .Retu = 8
                             .Dan = 2
                             .CellStyleNm = C_STYLENAME_KOUSA
                             .ValueAsNewRow = 0
 
-                        Case fldId.KOUSA6
-
+                        Case fldId.KOUSA_3_N
                             .Retu = 9
                             .Dan = 2
                             .CellStyleNm = C_STYLENAME_KOUSA
                             .ValueAsNewRow = 0
 
-                        Case fldId.SUNPOU4
+                        Case fldId.SUNPOU_4
                             .Retu = 10
                             .Dan = 1
                             .ColSpan = 2
-                            .CellStyleNm = C_STYLENAME_SUNPOU
+                            .CellStyleNm = C_STYLENAME_NAGASA
                             .ValueAsNewRow = 0
 
-                        Case fldId.KOUSA7
-
+                        Case fldId.KOUSA_4_P
                             .Retu = 10
                             .Dan = 2
                             .CellStyleNm = C_STYLENAME_KOUSA
                             .ValueAsNewRow = 0
 
-                        Case fldId.KOUSA8
-
+                        Case fldId.KOUSA_4_N
                             .Retu = 11
                             .Dan = 2
                             .CellStyleNm = C_STYLENAME_KOUSA
                             .ValueAsNewRow = 0
 
-                        ' Spans columns 10 and 11 on tier 0; SUNPOU4 and KOUSA7/8 use the same
-                        ' columns on tiers 1 and 2.
-                        Case fldId.JUR
-
+                        Case fldId.TANI_JUR
                             .Retu = 10
                             .Dan = 0
                             .ColSpan = 2
-                            .CellStyleNm = C_STYLENAME_JUR
+                            .CellStyleNm = C_STYLENAME_TANIJUR
                             .ValueAsNewRow = CDec(0)
 
-                        Case fldId.SUR
-
-                            .Retu = 12
-                            .Dan = 0
-                            .CellStyleNm = C_STYLENAME_SUR
-                            .ValueAsNewRow = CDec(0)
-
-                        Case fldId.JYURYOU
-
-                            .Retu = 12
-                            .Dan = 1
-                            .CellStyleNm = C_STYLENAME_JUR
-                            .ValueAsNewRow = CDec(0)
-
-
-                        Case fldId.HINCHI_CD
+                        Case fldId.SOUKO_RM
                             .Retu = 13
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.NOUKI
-
+                        Case fldId.G_TANKA_KBN
                             .Retu = 14
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT_MID
                             .ValueAsNewRow = ""
 
-                        Case fldId.KANDATE_KBN_NM
-
+                        Case fldId.TANKA_KBN
                             .Retu = 14
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT_MID
                             .ValueAsNewRow = ""
 
-                        Case fldId.JYURYOU_TANI_CD_NM
+                        Case fldId.INSU
+                            .Retu = 12
+                            .Dan = 0
+                            .CellStyleNm = C_STYLENAME_SUR
+                            .ValueAsNewRow = CDec(0)
 
+                        Case fldId.SUR_TANI_NM
                             .Retu = 15
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.JIYU_TANKA
+                        Case fldId.JUR
+                            .Retu = 12
+                            .Dan = 1
+                            .CellStyleNm = C_STYLENAME_JUR
+                            .ValueAsNewRow = CDec(0)
+
+                        Case fldId.GENTANKA
                             .Retu = 16
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TANKA
                             .ValueAsNewRow = CDec(0)
 
-                        Case fldId.JIYU_KINGAKU
+                        Case fldId.GENKA
                             .Retu = 17
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_KIN
                             .ValueAsNewRow = CDec(0)
 
-                        Case fldId.TEIKA_TANKA
+                        Case fldId.TANKA
                             .Retu = 16
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TANKA
                             .ValueAsNewRow = CDec(0)
 
-                        Case fldId.TEIKA_KINGAKU
+                        Case fldId.KIN
                             .Retu = 17
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_KIN
                             .ValueAsNewRow = CDec(0)
 
                         Case fldId.BIKOU
-
                             .Retu = 18
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
-                            ' BIKOU and SYANAI_BIKOU_FL are the only fields with CanEditAsNewRow
-                            ' set.
-                            .CanEditAsNewRow = True
 
-                        Case fldId.BIKOU2
-
+                        Case fldId.SIRSK_RM
                             .Retu = 18
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.SYANAI_BIKOU_FL
-
+                        Case fldId.CHECK_MK
                             .Retu = 19
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_CHK
                             .ValueAsNewRow = False
-                            .CanEditAsNewRow = True
-                        Case fldId.SYANAI_BIKOU
 
+                        Case fldId.HIN_SYU_RM
                             .Retu = 19
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.JUTYU_BIKOU
-
+                        Case fldId.KAZEI_RM
                             .Retu = 20
                             .Dan = 1
-                            .CellStyleNm = C_STYLENAME_TEXT
+                            .CellStyleNm = C_STYLENAME_TEXT_MID
                             .ValueAsNewRow = ""
-
 
                         Case Else
                             PO_ErrMsg = "スプレッド項目情報の設定ロジックに不具合がありました。（→ SetSpdFldInfo）" & vbCrLf _
@@ -772,9 +735,9 @@ Partial Public Class FRM_DR01_001
             Dim intGrId As Integer = m_SpdInfo.ColCnt_Dsp
             Dim intDanP As Integer = -1
             ' Hidden fields are packed three per column, one per tier. intDanP cycles 0, 1, 2 and
-            ' the column advances on the fourth field. With only GR_ID in the range, it lands on
+            ' the column advances on the fourth field. With only the one hidden field, it lands on
             ' tier 0 of column ColCnt_Dsp.
-            For i = fldId.GR_ID To fldId.GR_ID
+            For i = fldId.Count_Dsp To fldId.Count_All - 1
                 intDanP += 1
                 If intDanP > 2 Then
                     intDanP = 0
@@ -793,7 +756,7 @@ Partial Public Class FRM_DR01_001
                     .IsSkip = True
                     .CanEditAsNewRow = False
 
-                    If i = fldId.GR_ID Then
+                    If i = fldId.Count_Dsp Then
                         .CellStyleNm = C_STYLENAME_INTEGER
                         .ValueAsNewRow = 0
                     Else
@@ -802,7 +765,7 @@ Partial Public Class FRM_DR01_001
 
                         Exit Function
                     End If
-                    ' For example, if ColCnt_Dsp is 21, GR_ID sits in column 21 and ColCnt_All
+                    ' For example, if ColCnt_Dsp is 21, the hidden field sits in column 21 and ColCnt_All
                     ' becomes 22.
                     If .Retu + 1 > m_SpdInfo.ColCnt_All Then
                         m_SpdInfo.ColCnt_All = .Retu + 1    'スキップする項目は、後でこの値を加算する

@@ -7,6 +7,8 @@ Imports GrapeCity.Win.Editors
 Partial Public Class FRM_DR01_001
     Inherits FRM_COM01_001
 
+    Private Const FSI_ERR_SYSTEM As Integer = -255   'ｼｽﾃﾑｴﾗｰ
+
 #Region "データ取得系"
     ''' <summary>
     ''' Read-only display of one estimate by data number. Only m_Rireki(0) is shown: the current
@@ -53,7 +55,7 @@ Partial Public Class FRM_DR01_001
             With Me.m_Rireki(0)
                 lblDenYmd.Text = Com06.ToYMDFormat(.DEN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) ' 見積年月日
                 Select Case (.MIT_STATE)
-                    Case FKDef.genmMitState.Sit
+                    Case FKDef.genmMitState.Sittyu
                         radMitState_Sit.Checked = True
                     Case FKDef.genmMitState.KariMitumori
                         radMitState_Kari.Checked = True

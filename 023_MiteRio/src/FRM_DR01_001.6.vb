@@ -111,7 +111,7 @@ Partial Public Class FRM_DR01_001
             ' The slip tax is the summed line tax only for these three tax modes. Any other mode
             ' shows 0. IKKATUZEI_Sum is never part of it.
             Select Case P_OneHd.TAX_PROC_FL
-                Case genmTaxProcFl.DenSoto, genmTaxProcFl.DenUtiToku, genmTaxProcFl.DenMeisaiSoto
+                Case genmTaxProcFl.DenSoto, genmTaxProcFl.DenUti, genmTaxProcFl.DenMeisaiSoto
                     P_OneHd.ZEI_Denpyo = P_OneHd.ZEI_Sum
                 Case Else
                     P_OneHd.ZEI_Denpyo = 0

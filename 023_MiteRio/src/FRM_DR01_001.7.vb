@@ -456,10 +456,10 @@ Partial Public Class FRM_DR01_001
 
                 lblDenYmd.Text = Com06.ToYMDFormat(.DEN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
                 lblJyukakudo.Text = .JYU_KAKUDO
-                ' Any state other than MitUketuke or KariMitumori checks the Mit radio button, so
+                ' Any state other than Sittyu or KariMitumori checks the Mit radio button, so
                 ' exactly one of the three buttons is always set.
                 Select Case .MIT_STATE
-                    Case FKDef.genmMitState.MitUketuke
+                    Case FKDef.genmMitState.Sittyu
                         radMitState_Sit.Checked = True
                     Case FKDef.genmMitState.KariMitumori
                         radMitState_Kari.Checked = True
@@ -494,7 +494,7 @@ Partial Public Class FRM_DR01_001
 
                 ' The memo button works from this shared value, so the full untrimmed memo is
                 ' stored before the one-line form is built for the label.
-                MDL_Main.g_sMemo = .MEMO
+                g_sMemo = .MEMO
                 ' A memo of only whitespace counts as no memo.
                 If .MEMO.Trim() = "" Then
                     btnMemo.Text = "メモ 無"

@@ -365,14 +365,14 @@ Partial Public Class FRM_LU51_001
             ' Read-only fields ignore Space and F4.
             If ctl.ReadOnly Then Exit Sub
 
-            Dim lstJyuData As New List(Of FK03Jyu.gtypFK03Jyu)
+            Dim lstJyuData As New List(Of OrderLookup.OrderRecord)
             Select Case e.KeyCode
                 Case Keys.Space, Keys.F4
                     e.Handled = True
-                    FK03Jyu.EndSansyo()
+                    OrderLookup.EndSansyo()
                     ' Only a result of 0 copies the first selected order number. Any other result
                     ' leaves the text unchanged.
-                    If FK03Jyu.ShowSansyo(Me, lstJyuData, FK03Jyu.genmFK03InitialCond_SyukkaFl.Any, False, False, FK03Jyu.genmFK03JyuInitialCond_LogData.OutOfUse, False) = 0 Then
+                    If OrderLookup.ShowSansyo(Me, lstJyuData, OrderLookup.genmFK03InitialCond_SyukkaFl.Any, False, False, OrderLookup.genmFK03JyuInitialCond_LogData.OutOfUse, False) = 0 Then
                         ctl.Text = lstJyuData(0).JYU_NO
                     End If
 

@@ -67,22 +67,16 @@ Partial Public Class FRM_LU51_001
     ''' screen opens with the matching ID.
     ''' </summary>
     Private Const C_JYU_PGID As String = "D06"
-    Private Const C_JYU_EXENAME As String = "SeldaFen_D06.exe"
 
     Private Const C_URI_PGID As String = "D11"
-    Private Const C_URI_EXENAME As String = "SeldaFen_D11.exe"
 
     Private Const C_SIR_PGID As String = "D31"
-    Private Const C_SIR_EXENAME As String = "SeldaFen_D31.exe"
 
     Private Const C_NSK_PGID As String = "D41"
-    Private Const C_NSK_EXENAME As String = "SeldaFen_D41.exe"
 
     Private Const C_CUT_PGID As String = "D63"
-    Private Const C_CUT_EXENAME As String = "SeldaFen_D63.exe"
 
     Private Const C_PRD_PGID As String = "D61"
-    Private Const C_PRD_EXENAME As String = "SeldaFen_D61.exe"
     
     '帳票出力設定関連
     Private Const C_XLS_SHEET_NM_SUM As String = "受注No別原価合計表"

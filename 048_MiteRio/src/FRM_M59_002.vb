@@ -26,7 +26,12 @@ Public Class FRM_M59_002
             btnPrint.Visible = False
 
             'Excelタイプ取得
-            m_ExcelType = Type.GetTypeFromProgID("Excel.Application")
+            Try
+                m_ExcelType = Type.GetTypeFromProgID("Excel.Application")
+            Catch ex As NotImplementedException
+                ' No COM activation on this runtime (Mono): the same as Excel not installed.
+                m_ExcelType = Nothing
+            End Try
             ' With no Excel.Application ProgID registered, only the Excel button is disabled, and
             ' text output stays available.
             If m_ExcelType Is Nothing Then

@@ -705,7 +705,7 @@ Partial Class FRM_LU03_002
         Me.Controls.Add(Me.Label21)
         Me.Controls.Add(Me.btnCancel)
         Me.Controls.Add(Me.btnOk)
-        Me.Controls.Add(Me.tab1)
+        Me.Controls.Add(Me.MainTabControl)
         Me.Controls.Add(Me.Panel1)
         Me.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
@@ -721,7 +721,7 @@ Partial Class FRM_LU03_002
         CType(Me.cboKey3, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.cboKey2, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.cboKey1, System.ComponentModel.ISupportInitialize).EndInit()
-        Me.tab1.ResumeLayout(False)
+        Me.MainTabControl.ResumeLayout(False)
         Me.TabPage4.ResumeLayout(False)
         Me.Panel3.ResumeLayout(False)
         Me.Panel3.PerformLayout()

@@ -1,4 +1,4 @@
-Partial Class ReportOutputForm
+Partial Class FRM_LU03_002
     Inherits System.Windows.Forms.Form
 
     'メモ: 以下のプロシージャは Windows フォーム デザイナーで必要です。

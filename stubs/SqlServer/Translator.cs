@@ -599,6 +599,7 @@ public sealed class Translator
     List<Node> RewriteSeq(List<Node> s)
     {
         FixBlankComparisons(s);
+        FixCaseBlanks(s);
         var o = new List<Node>(s.Count);
         for (int i = 0; i < s.Count; i++)
         {
@@ -906,6 +907,34 @@ public sealed class Translator
         }
     }
 
+    /// <summary>A '' CASE branch beside numeric branches is 0 in SQL Server.</summary>
+    void FixCaseBlanks(List<Node> s)
+    {
+        var stack = new Stack<int>();
+        for (int i = 0; i < s.Count; i++)
+        {
+            if (s[i].Is("CASE")) stack.Push(i);
+            else if (s[i].Is("END") && stack.Count > 0)
+            {
+                int c = stack.Pop();
+                if (stack.Count > 0) continue;
+                char kind = '\0';
+                var blanks = new List<int>();
+                for (int j = c + 1; j < i; j++)
+                {
+                    if (!(s[j].Is("THEN") || s[j].Is("ELSE"))) continue;
+                    int end = s.FindIndex(j + 1, n => n.Is("WHEN") || n.Is("ELSE") || n.Is("END") || n.Is("CASE"));
+                    if (end < 0 || end > i) continue;
+                    var br = s.GetRange(j + 1, end - j - 1);
+                    if (br.Count == 1 && IsBlank(br[0])) { blanks.Add(j + 1); continue; }
+                    char k = br.Count == 1 && br[0].Kind == TK.Num ? 'n' : br.Count == 2 && br[0].Is("ISNULL") && br[1].Kind == TK.Group ? ColumnRefKind(SplitTop(br[1].Items)[0]) : ColumnRefKind(br);
+                    if (k == 'n') kind = 'n';
+                }
+                if (kind == 'n') foreach (var b in blanks) s[b] = Node.Num("0");
+            }
+        }
+    }
+
     static void FixBlank(List<Node> s, int at, char kind)
     {
         if (kind == 'n') s[at] = Node.Num("0");
@@ -979,7 +1008,7 @@ public sealed class Translator
         return o;
     }
 
-    /// <summary>INSERT .. SELECT: blank literals in the select list(s) aimed at number/date columns.</summary>
+    /// <summary>INSERT .. SELECT: string literals in the select list(s) aimed at number/date columns.</summary>
     void FixInsertSelect(List<Node> src, string table, List<string> cols)
     {
         if (cols == null) return;
@@ -995,10 +1024,13 @@ public sealed class Translator
             for (int k = i; k < stop; k++)
             {
                 if (src[k].IsOp(",")) { col++; continue; }
-                if (IsBlank(src[k]) && col < cols.Count && (k + 1 >= stop || src[k + 1].IsOp(",") || src[k + 1].Is("AS")) && (k == i || src[k - 1].IsOp(",")))
+                if (src[k].Kind == TK.Str && col < cols.Count && (k + 1 >= stop || src[k + 1].IsOp(",") || src[k + 1].Is("AS")) && (k == i || src[k - 1].IsOp(",")))
                 {
                     char kind = _schema.ColumnKind(table, cols[col]);
-                    FixBlank(src, k, kind);
+                    if (IsBlank(src[k])) FixBlank(src, k, kind);
+                    // a string for a date / number column (SELECT DISTINCT would keep it text in PostgreSQL)
+                    else if (kind == 'd') src[k] = Node.Raw("CAST(" + Emit(new List<Node> { src[k] }) + " AS timestamp)");
+                    else if (kind == 'n' && decimal.TryParse(src[k].Text, System.Globalization.NumberStyles.Number, System.Globalization.CultureInfo.InvariantCulture, out _)) src[k] = Node.Num(src[k].Text.Trim());
                 }
             }
             int next = -1;

@@ -8,6 +8,13 @@ Public Class ProgramStartTests
 
     <Theory>
     <InlineData("M66")>
+    <InlineData("M59")>
+    <InlineData("LU51")>
+    <InlineData("DL18")>
+    <InlineData("LU03")>
+    <InlineData("LZ15")>
+    <InlineData("DR01")>
+    <InlineData("C30")>
     <InlineData("DL01")>
     <InlineData("D15")>
     <InlineData("C15")>
