@@ -72,7 +72,7 @@ Partial Public Class FRM_M58_001
                             End If
                         End If
 
-                        If gtyp_extratnk.KousinSiji <> MstDef.defKousin.Non Then
+                        If gtyp_extratnk.KousinSiji <> MstDef.defKousin.Skip Then
 
                             gtyp_extratnk.KOUSYU_CD = m_Kousyu_cd
                             gtyp_extratnk.TO_SUNPOU = CDec(.Cells(lngRowIdx, C_COL_HJ_TO_SUNPOU).Value)

@@ -2,7 +2,7 @@ Public Class FRM_M58_002
     ''' <summary>
     ''' The names begin with a backslash because they are appended directly to directory paths.
     ''' </summary>
-    Private Const C_LST_FMT_FILENM As String = "\SeldaFen_ListFmtMst.xlsm"
+    Private Const C_LST_FMT_FILENM As String = "\FkHb_ListFmtMst.xlsm"
     Private Const C_WK_TXTFILE_NM As String = "\wk_エキストラ単価.txt"
     Private Const C_WK_EXP_TXTFILE_NM As String = "\wk_エキストラ単価Exp.txt"
     Private Const C_LST_EXP_MACRO_NM As String = "gSubMst_MakeExoprt"
@@ -25,7 +25,12 @@ Public Class FRM_M58_002
             '***************************
             'Excelがない場合、Excel出力を押せないようにする
             '***************************
-            Me.m_ExcelType = Type.GetTypeFromProgID("Excel.Application")
+            Try
+                Me.m_ExcelType = Type.GetTypeFromProgID("Excel.Application")
+            Catch ex As NotImplementedException
+                ' No COM activation on this runtime (Mono): the same as Excel not installed.
+                Me.m_ExcelType = Nothing
+            End Try
             If Me.m_ExcelType Is Nothing Then
                 'Excel出力ボタンを無効
                 Me.btnExcel.Enabled = False
@@ -78,7 +83,7 @@ Public Class FRM_M58_002
             '********************************
             If Com05_CheckFileExist(gstrXlsDirNm & C_LST_FMT_FILENM, False) <> 0 Then
                 strMsg = "テンプレートファイルがありません" & vbCrLf & _
-                    "(" & gstrXlsDirNm & "\SeldaFen_ListFmtMst.xlsm)"
+                    "(" & gstrXlsDirNm & "\FkHb_ListFmtMst.xlsm)"
                 Return
             End If
 

@@ -59,7 +59,7 @@ Partial Public Class FRM_LS03_001
             End If
 
             'Excel雛形ファイル名の設定
-            MDL_LS03_Main.m_ExcelTemplateNm = "SeldaFen_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
+            MDL_LS03_Main.m_ExcelTemplateNm = "FkHb_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
 
             '最後にコントロールのZオーダーを調整
             pnl1.SendToBack()

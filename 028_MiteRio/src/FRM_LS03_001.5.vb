@@ -216,7 +216,7 @@ Partial Public Class FRM_LS03_001
                 Case Is < 0
                     Return
 
-                Case MyRet.Inv
+                Case Com01Def.Com01Err.Inv
                     MessageBox.Show("仕入入力画面は表示中です。先に仕入入力画面を閉じてください", "仕入明細表", _
                                     MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     Return
@@ -229,7 +229,7 @@ Partial Public Class FRM_LS03_001
             PO_PgId = ""
             PO_PgSei = ""
             FindMode = FK01_FncEntry_PGID(C_SIRINP_PGID, PO_PgId, PO_PgSei, PO_ErrMsg, False)
-            If FindMode <> MyRet.OK Then
+            If FindMode <> Com01Def.Com01Err.Ok Then
                 ' A positive result means another terminal already holds this program. Its name
                 ' comes back in PO_PgSei. A negative result keeps the message set by the
                 ' registration call.
@@ -257,9 +257,9 @@ Partial Public Class FRM_LS03_001
                 Threading.Thread.Sleep(100)
                 FindMode = ReadPgHandle(C_SIRINP_PGID, PO_ErrMsg)
                 Select Case FindMode
-                    Case MyRet.OK
+                    Case Com01Def.Com01Err.Ok
                         Exit Do
-                    Case MyRet.Inv
+                    Case Com01Def.Com01Err.Inv
                         PI_Count += 1
                         If PI_Count > 50 Then
                             Exit Do
@@ -293,7 +293,7 @@ Partial Public Class FRM_LS03_001
         '   引数：PI_PgId     (INP)PGID
         '       ：PO_ErrMsg   (OUT)エラーメッセージ
         '   戻値：  0    - 正常
-        '           15(MyRet.Inv)  - 該当データなし
+        '           15(Com01Def.Com01Err.Inv)  - 該当データなし
         '           -255 - エラー
 
         Dim L_Cn As Com01Def.Com01Err
@@ -301,7 +301,7 @@ Partial Public Class FRM_LS03_001
         Dim dsAct As DataSet = Nothing
 
         ' Starts as -255, so an empty ID or an exception returns the error code. Only a found row
-        ' changes it to MyRet.OK.
+        ' changes it to Com01Def.Com01Err.Ok.
         ReadPgHandle = -255
 
         Try
@@ -339,11 +339,11 @@ Partial Public Class FRM_LS03_001
             End If
 
             If L_Cn = Com01Def.Com01Err.Inv Then
-                ReadPgHandle = MyRet.Inv
+                ReadPgHandle = Com01Def.Com01Err.Inv
                 Exit Try
             End If
 
-            ReadPgHandle = MyRet.OK
+            ReadPgHandle = Com01Def.Com01Err.Ok
 
         Catch L_Exp As Exception
             Dim L_St As StackFrame = New StackTrace().GetFrame(0)
@@ -427,7 +427,7 @@ Partial Public Class FRM_LS03_001
                 Exit Try
             End If
 
-            If L_RtnCD = MyRet.Inv Then
+            If L_RtnCD = Com01Def.Com01Err.Inv Then
                 PO_ErrMsg = "出力するデータがありません"
                 Exit Try
             End If
@@ -701,7 +701,7 @@ Partial Public Class FRM_LS03_001
     '''------------------------------------------------------------------------------------
     Protected Function PrintCommon(ByVal PI_ForExcel As Boolean, ByRef PO_ErrMsg As String) As Integer
 
-        ' Returns -255 unless every step finishes, and MyRet.OK only then. Errors are not shown
+        ' Returns -255 unless every step finishes, and Com01Def.Com01Err.Ok only then. Errors are not shown
         ' here; the caller displays PO_ErrMsg.
         PrintCommon = -255
 
@@ -710,7 +710,7 @@ Partial Public Class FRM_LS03_001
             PO_ErrMsg = ""
 
             'デザインファイルのチェック
-            If Com05_CheckFileExist(gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> MyRet.OK Then
+            If Com05_CheckFileExist(gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "デザインファイルがありません" & vbCrLf & "(" & gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
                 Exit Try
             End If
@@ -780,7 +780,7 @@ Partial Public Class FRM_LS03_001
             Call FK01_FncToTopGamen(Me.Handle, PO_ErrMsg)  'スプレッドにフォーカスが行かないと、SetDataが帳票CLに入らない！！！！！
             m_frmSyori.Close()
             m_frmSyori = Nothing
-            PrintCommon = MyRet.OK
+            PrintCommon = Com01Def.Com01Err.Ok
 
         Catch Exp As Exception
             Dim St As StackFrame = New StackTrace().GetFrame(0)

@@ -385,7 +385,7 @@ Partial Class FRM_LS03_002
         Me.txtHinCdFr.orgNeedValidCheck = True
         Me.txtHinCdFr.orgNeedZaikoYou = False
         Me.txtHinCdFr.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
-        Me.txtHinCdFr.orgTargetMaster = LornefenFKCommon.Ctl_GcCdBox.CdBoxMstType.Hin
+        Me.txtHinCdFr.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Hin
         Me.txtHinCdFr.Size = New System.Drawing.Size(168, 19)
         Me.txtHinCdFr.TabIndex = 4
         Me.txtHinCdFr.Text = "12345678901234567890"
@@ -467,7 +467,7 @@ Partial Class FRM_LS03_002
         Me.txtSoukoCd.orgNeedValidCheck = True
         Me.txtSoukoCd.orgNeedZaikoYou = False
         Me.txtSoukoCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
-        Me.txtSoukoCd.orgTargetMaster = LornefenFKCommon.Ctl_GcCdBox.CdBoxMstType.Souko
+        Me.txtSoukoCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Souko
         Me.txtSoukoCd.Size = New System.Drawing.Size(55, 19)
         Me.txtSoukoCd.TabIndex = 1
         Me.txtSoukoCd.Text = "1234"
@@ -961,7 +961,7 @@ Partial Class FRM_LS03_002
         Me.txtKeijouCd.orgNeedValidCheck = True
         Me.txtKeijouCd.orgNeedZaikoYou = False
         Me.txtKeijouCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
-        Me.txtKeijouCd.orgTargetMaster = LornefenFKCommon.Ctl_GcCdBox.CdBoxMstType.Keijou
+        Me.txtKeijouCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Keijou
         Me.txtKeijouCd.Size = New System.Drawing.Size(55, 19)
         Me.txtKeijouCd.TabIndex = 69
         Me.txtKeijouCd.Text = "1234"
@@ -992,7 +992,7 @@ Partial Class FRM_LS03_002
         Me.txtKousyuCd.orgNeedValidCheck = True
         Me.txtKousyuCd.orgNeedZaikoYou = False
         Me.txtKousyuCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
-        Me.txtKousyuCd.orgTargetMaster = LornefenFKCommon.Ctl_GcCdBox.CdBoxMstType.Kousyu
+        Me.txtKousyuCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Kousyu
         Me.txtKousyuCd.Size = New System.Drawing.Size(55, 19)
         Me.txtKousyuCd.TabIndex = 68
         Me.txtKousyuCd.Text = "1234"
@@ -1081,7 +1081,7 @@ Partial Class FRM_LS03_002
         Me.txtHinBnrCd6.orgNeedValidCheck = True
         Me.txtHinBnrCd6.orgNeedZaikoYou = False
         Me.txtHinBnrCd6.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
-        Me.txtHinBnrCd6.orgTargetMaster = LornefenFKCommon.Ctl_GcCdBox.CdBoxMstType.HinBnr6
+        Me.txtHinBnrCd6.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr6
         Me.txtHinBnrCd6.Size = New System.Drawing.Size(55, 19)
         Me.txtHinBnrCd6.TabIndex = 57
         Me.txtHinBnrCd6.Text = "1234"

@@ -106,13 +106,13 @@ Partial Module MDL_LS03_001
                         ' slip-level tax column: KAIK_IKKATUZEI for Torihiki_Kake only,
                         ' MIHA_IKKATUZEI for Torihiki_Miha only, and IKKATUZEI for both or
                         ' neither.
-                        meisaiColumnList.Add("CASE SH.TAX_PROC_FL WHEN " & FKDef.enmTaxProc.Syousai & " THEN SB.KIN " &
+                        meisaiColumnList.Add("CASE SH.TAX_PROC_FL WHEN " & FKDef.genmTaxProc.Mikaku & " THEN SB.KIN " &
                                              "ELSE (SB.ZEIOFF + SB.KAIK_IKKATUZEI) END AS TARGET_KIN")
                     ElseIf Not m_curJoken.Torihiki_Kake And m_curJoken.Torihiki_Miha Then
-                        meisaiColumnList.Add("CASE SH.TAX_PROC_FL WHEN " & FKDef.enmTaxProc.Syousai & " THEN SB.KIN " &
+                        meisaiColumnList.Add("CASE SH.TAX_PROC_FL WHEN " & FKDef.genmTaxProc.Mikaku & " THEN SB.KIN " &
                                              "ELSE (SB.ZEIOFF + SB.MIHA_IKKATUZEI) END AS TARGET_KIN")
                     Else
-                        meisaiColumnList.Add("CASE SH.TAX_PROC_FL WHEN " & FKDef.enmTaxProc.Syousai & " THEN SB.KIN " &
+                        meisaiColumnList.Add("CASE SH.TAX_PROC_FL WHEN " & FKDef.genmTaxProc.Mikaku & " THEN SB.KIN " &
                                              "ELSE (SB.ZEIOFF + SB.IKKATUZEI) END AS TARGET_KIN")
                     End If
                 End If

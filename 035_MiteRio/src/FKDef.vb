@@ -1483,6 +1483,10 @@ Public Module FKDef
         SoukoMovingAvg = 12
         MonthlySoukoAve = 13
         Lot = 21
+        ' 原価再計算(F10)が名前で使う区分。商品マスタ・運用設定の画面はこれらを選ばせないので、どの商品もこの値を持たない。
+        SykSnk = -1
+        HndnPm = -2
+        KousiSk = -3
     End Enum
     Public Enum genmJurHsuFl
         MarumeJis

@@ -576,8 +576,8 @@ Partial Module CostRecalcModule
 
                         If useMacBdHead.DATA_NO = useMacZaiHead.DATA_NO Then
                             '差額計上のカウント（同一伝票内、伝票区分=K12 の原価金額がマイナスの場合、K13の件数）
-                            Dim LstScrapRuikeiCal As New List(Of MDL_D65_001.gtypCalcScrap)
-                            Dim udtCalcScrap As New MDL_D65_001.gtypCalcScrap
+                            Dim LstScrapRuikeiCal As New List(Of ScrapCalculator.gtypCalcScrap)
+                            Dim udtCalcScrap As New ScrapCalculator.gtypCalcScrap
 
                             udtCalcScrap.Initialize()
 
@@ -1050,13 +1050,13 @@ Partial Module CostRecalcModule
                                 Case genmTaxProcFl.DenUti     '伝票単位（内税）
                                     Call COM07_CalcZeiOff(useUriBody.GENKA,
                                                           CDec(useUriBody.ZEIRIT),
-                                                          TaxKind.Uti,
+                                                          Com07_Zeikbn.Uti,
                                                           CType(useUriHead.TAX_HSU_FL, Com07_RoundKbn),
                                                           useUriBody.GEN_ZEIOFF, useUriBody.GEN_ZEI)
                                 Case genmTaxProcFl.SeiqSoto, genmTaxProcFl.DenSoto, genmTaxProcFl.DenMeisaiSoto     '請求単位（外税）、伝票単位（外税）、伝票内訳書単位（外税）
                                     Call COM07_CalcZeiOff(useUriBody.GENKA,
                                                           CDec(useUriBody.ZEIRIT),
-                                                          TaxKind.Soto,
+                                                          Com07_Zeikbn.Soto,
                                                           CType(useUriHead.TAX_HSU_FL, Com07_RoundKbn),
                                                           useUriBody.GEN_ZEIOFF, useUriBody.GEN_ZEI)
                                 Case Else

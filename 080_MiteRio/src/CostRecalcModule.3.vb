@@ -40,7 +40,7 @@ Partial Module CostRecalcModule
         L_Sb.AppendLine(" D63.JUR_GENTANKA, ")
         ' ISNULL only covers a null column on an item row that was found. The INNER JOIN already
         ' drops lines that have no item master row for this company.
-        L_Sb.AppendLine(" ISNULL(M52.KNG_HSU_FL, " & genmKngHsuFl.Mukou & ") AS Hin_KNG_HSU_FL, ")
+        L_Sb.AppendLine(" ISNULL(M52.KNG_HSU_FL, " & genmKngHsuFl.Nasi & ") AS Hin_KNG_HSU_FL, ")
         L_Sb.AppendLine(" ISNULL(M52.GENKA_HOU, " & genmGenkaHou.SykSnk & ") AS Hin_GENKA_HOU ")
 
         L_Sb.AppendLine("FROM ")
@@ -56,10 +56,10 @@ Partial Module CostRecalcModule
         L_Sb.AppendLine("WHERE ")
         ' SoukoGenk selects items whose KANSEIHIN_FL is Hajime. Every other calculation target
         ' selects Owari. This test is repeated identically in each list.
-        If m_CalcGenkaTaisyo = genTaisyo.SoukoGenk Then
-            L_Sb.AppendLine(" M52.KANSEIHIN_FL = " & genKansei.Hajime & " AND ")
+        If m_CalcGenkaTaisyo = genmKanseihinFl.Normal Then
+            L_Sb.AppendLine(" M52.KANSEIHIN_FL = " & genmKanseihinFl.Normal & " AND ")
         Else
-            L_Sb.AppendLine(" M52.KANSEIHIN_FL = " & genKansei.Owari & " AND ")
+            L_Sb.AppendLine(" M52.KANSEIHIN_FL = " & genmKanseihinFl.Kanseihin & " AND ")
         End If
         ' Moving-average-only mode narrows the items to SoukoMovingAvg. Otherwise three costing
         ' methods are included, and this set is shared by all six lists.
@@ -158,10 +158,10 @@ Partial Module CostRecalcModule
         ' RTRIM makes an all-space code count as blank, so lines without an item are skipped. A
         ' NULL code also fails this comparison.
         L_Sb.AppendLine(" RTRIM(D42.HIN_CD) <> '' AND ")
-        If m_CalcGenkaTaisyo = genTaisyo.SoukoGenk Then
-            L_Sb.AppendLine(" M52.KANSEIHIN_FL = " & genKansei.Hajime & " AND ")
+        If m_CalcGenkaTaisyo = genmKanseihinFl.Normal Then
+            L_Sb.AppendLine(" M52.KANSEIHIN_FL = " & genmKanseihinFl.Normal & " AND ")
         Else
-            L_Sb.AppendLine(" M52.KANSEIHIN_FL = " & genKansei.Owari & " AND ")
+            L_Sb.AppendLine(" M52.KANSEIHIN_FL = " & genmKanseihinFl.Kanseihin & " AND ")
         End If
 
         If m_CalcGenkaSoukoAVG_Only = True Then
@@ -250,10 +250,10 @@ Partial Module CostRecalcModule
         ' Only these four sales slip codes are recalculated. Other detail codes on the same slip
         ' are skipped.
         L_Sb.AppendLine(" D12.DENKU_CD IN ('510', '520', '511', '521') AND ")
-        If m_CalcGenkaTaisyo = genTaisyo.SoukoGenk Then
-            L_Sb.AppendLine(" M52.KANSEIHIN_FL = " & genKansei.Hajime & " AND ")
+        If m_CalcGenkaTaisyo = genmKanseihinFl.Normal Then
+            L_Sb.AppendLine(" M52.KANSEIHIN_FL = " & genmKanseihinFl.Normal & " AND ")
         Else
-            L_Sb.AppendLine(" M52.KANSEIHIN_FL = " & genKansei.Owari & " AND ")
+            L_Sb.AppendLine(" M52.KANSEIHIN_FL = " & genmKanseihinFl.Kanseihin & " AND ")
         End If
 
         If m_CalcGenkaSoukoAVG_Only = True Then
@@ -263,7 +263,7 @@ Partial Module CostRecalcModule
         End If
         ' In HaitYmd mode, sales are picked by the hand-over date instead of the slip date. The
         ' same target date therefore selects different slips depending on gunyZAIKO_KJN.
-        If gunyZAIKO_KJN = InventoryKjnMode.HaitYmd Then
+        If gunyZAIKO_KJN = genmZaikoKjn.HaitYmd Then
             '引渡年月日で更新する場合
             L_Sb.AppendLine(" D11.HAIT_YMD = '" & Replace(PI_TargetYmd, "'", "''") & "' AND ")
         Else
@@ -351,10 +351,10 @@ Partial Module CostRecalcModule
         ' selected line.
         L_Sb.AppendLine(" RTRIM(D62.Z_SOUKO_CD) <> '' AND ")
         L_Sb.AppendLine(" RTRIM(D62.HIN_CD) <> '' AND ")
-        If m_CalcGenkaTaisyo = genTaisyo.SoukoGenk Then
-            L_Sb.AppendLine(" M52.KANSEIHIN_FL = " & genKansei.Hajime & " AND ")
+        If m_CalcGenkaTaisyo = genmKanseihinFl.Normal Then
+            L_Sb.AppendLine(" M52.KANSEIHIN_FL = " & genmKanseihinFl.Normal & " AND ")
         Else
-            L_Sb.AppendLine(" M52.KANSEIHIN_FL = " & genKansei.Owari & " AND ")
+            L_Sb.AppendLine(" M52.KANSEIHIN_FL = " & genmKanseihinFl.Kanseihin & " AND ")
         End If
 
         If m_CalcGenkaSoukoAVG_Only = True Then
@@ -437,10 +437,10 @@ Partial Module CostRecalcModule
         L_Sb.AppendLine("WHERE ")
         L_Sb.AppendLine(" RTRIM(D66.SOUKO_CD) <> '' AND ")
         L_Sb.AppendLine(" RTRIM(D66.HIN_CD) <> '' AND ")
-        If m_CalcGenkaTaisyo = genTaisyo.SoukoGenk Then
-            L_Sb.AppendLine(" M52.KANSEIHIN_FL = " & genKansei.Hajime & " AND ")
+        If m_CalcGenkaTaisyo = genmKanseihinFl.Normal Then
+            L_Sb.AppendLine(" M52.KANSEIHIN_FL = " & genmKanseihinFl.Normal & " AND ")
         Else
-            L_Sb.AppendLine(" M52.KANSEIHIN_FL = " & genKansei.Owari & " AND ")
+            L_Sb.AppendLine(" M52.KANSEIHIN_FL = " & genmKanseihinFl.Kanseihin & " AND ")
         End If
         If m_CalcGenkaSoukoAVG_Only = True Then
             L_Sb.AppendLine(" M52.GENKA_HOU = " & genmGenkaHou.SoukoMovingAvg & " AND ")
@@ -450,7 +450,7 @@ Partial Module CostRecalcModule
         ' Processing records are picked by completion date, not slip date, and only when KAKOU_FL
         ' is KanryoZumi. Unfinished processing is never included, whatever its dates.
         L_Sb.AppendLine(" D65.KANRYO_YMD = '" & Replace(PI_TargetYmd, "'", "''") & "' AND ")
-        L_Sb.AppendLine(" D65.KAKOU_FL = " & genKakoFl.KanryoZumi & " AND ")
+        L_Sb.AppendLine(" D65.KAKOU_FL = " & genmMacFl.Jisseki & " AND ")
         L_Sb.AppendLine(" D65.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' ")
 
         PO_Sql_WithOut_OrderBy = L_Sb.ToString
@@ -507,7 +507,7 @@ Partial Module CostRecalcModule
         L_Sb.AppendLine(" D67.LOT_RENBAN, ")
         L_Sb.AppendLine(" D67.SUR_GENTANKA, ")
         L_Sb.AppendLine(" D67.JUR_GENTANKA, ")
-        L_Sb.AppendLine(" ISNULL(M52.KNG_HSU_FL," & genKngHsuFl.Mukou & ") AS Hin_KNG_HSU_FL, ")
+        L_Sb.AppendLine(" ISNULL(M52.KNG_HSU_FL," & genmKngHsuFl.Nasi & ") AS Hin_KNG_HSU_FL, ")
         '原価法
         L_Sb.AppendLine(" ISNULL(M52.GENKA_HOU, " & genmGenkaHou.SykSnk & ") AS Hin_GENKA_HOU ")
 
@@ -525,10 +525,10 @@ Partial Module CostRecalcModule
         L_Sb.AppendLine("WHERE ")
         L_Sb.AppendLine(" RTRIM(D67.SOUKO_CD) <> '' AND ")
         L_Sb.AppendLine(" RTRIM(D67.HIN_CD) <> '' AND ")
-        If m_CalcGenkaTaisyo = genTaisyo.SoukoGenk Then
-            L_Sb.AppendLine(" M52.KANSEIHIN_FL = " & genKansei.Hajime & " AND ")
+        If m_CalcGenkaTaisyo = genmKanseihinFl.Normal Then
+            L_Sb.AppendLine(" M52.KANSEIHIN_FL = " & genmKanseihinFl.Normal & " AND ")
         Else
-            L_Sb.AppendLine(" M52.KANSEIHIN_FL = " & genKansei.Owari & " AND ")
+            L_Sb.AppendLine(" M52.KANSEIHIN_FL = " & genmKanseihinFl.Kanseihin & " AND ")
         End If
         If m_CalcGenkaSoukoAVG_Only = True Then
             L_Sb.AppendLine(" M52.GENKA_HOU = " & genmGenkaHou.SoukoMovingAvg & " AND ")
@@ -538,7 +538,7 @@ Partial Module CostRecalcModule
         ' As with the material list, parts are picked by completion date, and only from completed
         ' processing headers.
         L_Sb.AppendLine(" D65.KANRYO_YMD = '" & Replace(PI_TargetYmd, "'", "''") & "' AND ")
-        L_Sb.AppendLine(" D65.KAKOU_FL = " & genKakoFl.KanryoZumi & " AND ")
+        L_Sb.AppendLine(" D65.KAKOU_FL = " & genmMacFl.Jisseki & " AND ")
         L_Sb.AppendLine(" D65.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' ")
 
         PO_Sql_WithOut_OrderBy = L_Sb.ToString

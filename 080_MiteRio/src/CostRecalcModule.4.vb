@@ -70,7 +70,7 @@ Partial Module CostRecalcModule
             PO_SeekSoukoMSoukoMovingAvg = 0
 
             ds = New DataSet
-            iRet = AppGlobals.gcnnMain.ExecuteAdapter(PI_Sql, ds, "")
+            iRet = FK01.gcnnMain.ExecuteAdapter(PI_Sql, ds, "")
 
             If iRet <> 0 Then
                 ' Inv is not treated as a failure: it returns 0 with an empty list, an empty
@@ -218,7 +218,7 @@ Partial Module CostRecalcModule
             PO_SeekSoukoMSoukoMovingAvg = 0
 
             ds = New DataSet
-            iRet = AppGlobals.gcnnMain.ExecuteAdapter(PI_Sql, ds, "")
+            iRet = FK01.gcnnMain.ExecuteAdapter(PI_Sql, ds, "")
 
             If iRet <> 0 Then
                 If (iRet = Com01Def.Com01Err.Inv) Then
@@ -340,7 +340,7 @@ Partial Module CostRecalcModule
             PO_SeekSoukoMSoukoMovingAvg = 0
 
             ds = New DataSet
-            iRet = AppGlobals.gcnnMain.ExecuteAdapter(PI_Sql, ds, "")
+            iRet = FK01.gcnnMain.ExecuteAdapter(PI_Sql, ds, "")
 
             If iRet <> 0 Then
                 If (iRet = Com01Def.Com01Err.Inv) Then
@@ -478,7 +478,7 @@ Partial Module CostRecalcModule
             PO_SeekSoukoMSoukoMovingAvg = 0
 
             ds = New DataSet
-            iRet = AppGlobals.gcnnMain.ExecuteAdapter(PI_Sql, ds, "")
+            iRet = FK01.gcnnMain.ExecuteAdapter(PI_Sql, ds, "")
 
 
             If iRet <> 0 Then

@@ -65,7 +65,7 @@ Partial Module CostRecalcModule
 
                 ' Set to 1 as soon as any body row's product uses the moving average, and never
                 ' reset within the loop.
-                If CInt(dt.Rows(J)("Hin_GENKA_HOU")) = CInt(AppDefinitions.genmGenkaHou.MovingAVG) Then
+                If CInt(dt.Rows(J)("Hin_GENKA_HOU")) = CInt(FKDef.genmGenkaHou.SoukoMovingAvg) Then
                     PO_SeekSoukoMSoukoMovingAvg = 1
                 End If
             Next
@@ -350,7 +350,7 @@ Partial Module CostRecalcModule
         sb.AppendLine("   Target.HIN_CD = WK.HIN_CD ")
         sb.AppendLine("WHERE ")
 
-        If gunyZAIKO_KJN = AppDefinitions.InventoryKjnMode.HaitYmd Then
+        If gunyZAIKO_KJN = FKDef.genmZaikoKjn.HaitYmd Then
             ' Quotes are doubled so the value stays inside its SQL string literal.
             sb.AppendLine(" WK.INOUT_YMD >= '" & Replace(gunyZAIKO_KAISI_YMD, "'", "''") & "' AND ")
         Else
@@ -361,7 +361,7 @@ Partial Module CostRecalcModule
         ' (DEN_BNR_CD '1' or a listed DENKU_CD) count through the target day itself, while all
         ' other rows count only before it. For example, a receipt dated the target day is summed,
         ' but an issue on that day is not.
-        If gunyZAIKO_KJN = AppDefinitions.InventoryKjnMode.HaitYmd Then
+        If gunyZAIKO_KJN = FKDef.genmZaikoKjn.HaitYmd Then
             '<<対象日付1 > 入庫ベース>>
             'PI_TargetYmd（処理時有効日付）までの入庫分 である !!!
             'PI_TargetYmd（処理時有効日付）より前の出庫分 である !!! → 前日まで有効
@@ -454,7 +454,7 @@ Partial Module CostRecalcModule
     Private Function GetLastSirTnk(ByVal PI_TargetYmd As String _
                                    , ByVal PI_HinCd As String _
                                    , ByVal PI_GTankaKbn As String _
-                                   , ByRef PI_TaxProcFl As AppDefinitions.genmTaxProcFl _
+                                   , ByRef PI_TaxProcFl As FKDef.genmTaxProcFl _
                                    , ByVal PI_Zeirit As Integer _
                                    , ByRef PO_Tanka As Decimal _
                                    , ByRef PO_ErrMsg As String _
@@ -493,11 +493,11 @@ Partial Module CostRecalcModule
             sb.AppendLine("   D31.SIRSK_CD = M42.SIRSK_CD) ")
 
             sb.AppendLine("WHERE ")
-            sb.AppendLine(" D31.KAKOU_FL <> " & CInt(AppDefinitions.genmKakouFl.Jyun) & " AND ")
+            sb.AppendLine(" D31.KAKOU_FL <> " & CInt(FKDef.genmKakouFl.Kakou) & " AND ")
             sb.AppendLine(" D32.HIN_CD = '" & Replace(Trim(PI_HinCd), "'", "''") & "' AND ")
             sb.AppendLine(" D32.CHOKUSO_FL <> 1 AND ")
 
-            sb.AppendLine(" C06.TANKA_UPD_FL <> " & CInt(AppDefinitions.genmTankaUpdFl.FUpd) & " AND ")
+            sb.AppendLine(" C06.TANKA_UPD_FL <> " & CInt(FKDef.genmTankaUpdFl.Nasi) & " AND ")
             sb.AppendLine(" D31.DEN_YMD <= '" & Replace(PI_TargetYmd, "'", "''") & "' AND ")
             sb.AppendLine(" D31.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' ")
 
@@ -536,16 +536,16 @@ Partial Module CostRecalcModule
                     End If
 
                     '単価に消費税を加算する。
-                    If PI_TaxProcFl = AppDefinitions.genmTaxProcFl.DenUti Then
+                    If PI_TaxProcFl = FKDef.genmTaxProcFl.DenUti Then
                         ' PI_Zeirit is a whole percentage, and / is floating division. For
                         ' example, 8 gives a factor of 1.08, so 100 becomes 108.
                         PO_Tanka = PO_Tanka * (1 + PI_Zeirit / 100)
                     End If
 
                     'COM07を用いて単価の端数処理を行う
-                    PO_Tanka = CommonRounding.COM07_RoundDecimal(System.Convert.ToDouble(PO_Tanka) _
+                    PO_Tanka = Com07.COM07_RoundDecimal(System.Convert.ToDouble(PO_Tanka) _
                                                 , gKetaTANKA_SYOSU_CALC _
-                                                , CommonRounding.Com07_RoundKbn.UpDown _
+                                                , Com07.Com07_RoundKbn.UpDown _
                                                 , False)
 
                     intRtn = 0
@@ -586,7 +586,7 @@ Partial Module CostRecalcModule
                                      , ByVal PI_SoukoCd As String _
                                      , ByVal PI_HinCd As String _
                                      , ByVal PI_GTankaKbn As String _
-                                     , ByRef PI_TaxProcFl As AppDefinitions.genmTaxProcFl _
+                                     , ByRef PI_TaxProcFl As FKDef.genmTaxProcFl _
                                      , ByVal PI_Zeirit As Integer _
                                      , ByRef PO_Tanka As Decimal _
                                      , ByRef PO_ErrMsg As String _
@@ -635,14 +635,14 @@ Partial Module CostRecalcModule
                         End If
 
                         '単価に消費税を加算する。
-                        If PI_TaxProcFl = AppDefinitions.genmTaxProcFl.DenUti Then
+                        If PI_TaxProcFl = FKDef.genmTaxProcFl.DenUti Then
                             PO_Tanka = PO_Tanka * (1 + PI_Zeirit / 100)
                         End If
 
                         'COM07を用いて単価の端数処理を行う
-                        PO_Tanka = CommonRounding.COM07_RoundDecimal(System.Convert.ToDouble(PO_Tanka) _
+                        PO_Tanka = Com07.COM07_RoundDecimal(System.Convert.ToDouble(PO_Tanka) _
                                                     , gKetaTANKA_SYOSU_CALC _
-                                                    , CommonRounding.Com07_RoundKbn.UpDown _
+                                                    , Com07.Com07_RoundKbn.UpDown _
                                                     , False)
 
                         ' The grouping in MakeSql_GetRuikeiSum gives one row per warehouse and

@@ -17,7 +17,7 @@ Partial Module CostRecalcModule
     ''' <returns>0:正常取得、-255:異常終了</returns>
     ''' <remarks>在庫テーブルから取得する
     ''' </remarks>
-    Private Function CalcMonthlySoukoAve(ByVal PI_HinCd As String, ByVal PI_GTankaKbn As String, ByRef PI_TaxProcFl As AppDefinitions.genmTaxProcFl, ByVal PI_Zeirit As Integer, _
+    Private Function CalcMonthlySoukoAve(ByVal PI_HinCd As String, ByVal PI_GTankaKbn As String, ByRef PI_TaxProcFl As FKDef.genmTaxProcFl, ByVal PI_Zeirit As Integer, _
                                           ByRef PO_Tanka As Decimal, ByRef PO_ErrMsg As String) As Integer
         Dim lngFn As Integer = -255
 
@@ -56,12 +56,12 @@ Partial Module CostRecalcModule
                 ' Tax is added only for DenUti. PI_Zeirit / 100 is floating division, so a rate of
                 ' 8 adds 8% and a price of 250 becomes 270. Rounding follows, so the tax-included
                 ' price is rounded once.
-                If PI_TaxProcFl = AppDefinitions.genmTaxProcFl.DenUti Then
+                If PI_TaxProcFl = FKDef.genmTaxProcFl.DenUti Then
                     PO_Tanka = PO_Tanka * (1 + (PI_Zeirit / 100))
                 End If
 
                 '単価の小数点以下桁数
-                PO_Tanka = COM07_RoundDecimal(PO_Tanka, AppGlobals.gKetaTANKA_SYOSU_CALC, Com07_RoundKbn.UpDown, False)
+                PO_Tanka = COM07_RoundDecimal(PO_Tanka, FK01.gKetaTANKA_SYOSU_CALC, Com07_RoundKbn.UpDown, False)
 
                 lngFn = 0
 
@@ -89,7 +89,7 @@ Partial Module CostRecalcModule
         '更新情報
         Dim strKousinDate As String
         '入出庫伝票情報
-        Dim udtNskDen As ReceiptIssueRecords.gtypNskHd
+        Dim udtNskDen As CLS_D41_Nsk.gtypNskHd
 
 
         Try
@@ -98,7 +98,7 @@ Partial Module CostRecalcModule
 
             ' The time stamp comes from the server, once per slip, so all its lines share one
             ' value.
-            strKousinDate = AppGlobals.gcnnMain.GetSvrTime()
+            strKousinDate = FK01.gcnnMain.GetSvrTime()
 
             '対象伝票番号の入出庫伝票を取得する
             intReturn = _nyushukkoData.GetOneDenpyo(PI_NskHd.DATA_NO, udtNskDen, PO_ErrMsg)
@@ -116,7 +116,7 @@ Partial Module CostRecalcModule
             '単価・金額・消費税を設定する
             For ix As Integer = 0 To PI_NskHd.Bd.Count - 1
                 For jx As Integer = 0 To udtNskDen.Bd.Count - 1
-                    Dim udtNskBd As New ReceiptIssueRecords.gtypNskBd
+                    Dim udtNskBd As New CLS_D41_Nsk.gtypNskBd
                     udtNskBd = udtNskDen.Bd(jx)
 
                     If PI_NskHd.Bd(ix).MEI_SEQ = udtNskBd.MEI_SEQ Then
@@ -128,7 +128,7 @@ Partial Module CostRecalcModule
                         udtNskBd.JUR_TANKA_ZEIOFF = PI_NskHd.Bd(ix).JUR_TANKA_ZEIOFF
 
                         udtNskBd.ZEI = PI_NskHd.Bd(ix).ZEI
-                        udtNskBd.KousinSiji = ReceiptIssueRecords.enmKouSiji.Upd
+                        udtNskBd.KousinSiji = CLS_D41_Nsk.enmKouSiji.Upd
 
                         ' Writing the line back keeps the change in the slip even if Bd hands out
                         ' copies of its elements.
@@ -141,7 +141,7 @@ Partial Module CostRecalcModule
 
             ' The changed lines and the header are both marked Upd before the whole slip goes to
             ' UpdateOneDenpyo.
-            udtNskDen.KousinSiji = ReceiptIssueRecords.enmKouSiji.Upd
+            udtNskDen.KousinSiji = CLS_D41_Nsk.enmKouSiji.Upd
 
 
             intReturn = _nyushukkoData.UpdateOneDenpyo(udtNskDen, strKousinDate, False, PO_ErrMsg)
@@ -187,7 +187,7 @@ Partial Module CostRecalcModule
             PO_ErrMsg = ""
             udtUriDen = Nothing
 
-            strKousinDate = AppGlobals.gcnnMain.GetSvrTime()
+            strKousinDate = FK01.gcnnMain.GetSvrTime()
 
             '対象伝票番号の売上伝票を取得する
             intReturn = m_clsUri.GetOneDenpyo(PI_UriHd.DATA_NO, udtUriDen, PO_ErrMsg)
@@ -264,14 +264,14 @@ Partial Module CostRecalcModule
         '更新情報
         Dim strKousinDate As String
         '切断伝票情報
-        Dim lstCutDen As New List(Of CuttingRecords.gtypCut)
+        Dim lstCutDen As New List(Of CLS_D63_Cut.gtypCut)
 
 
         ' Any Exit Try before the end returns -255.
         Try
             PO_ErrMsg = ""
 
-            strKousinDate = AppGlobals.gcnnMain.GetSvrTime()
+            strKousinDate = FK01.gcnnMain.GetSvrTime()
 
             '対象伝票番号の切断伝票を取得する
             intReturn = _cutData.GetOneDenpyo(PI_Cutlst(0).DATA_NO, 0, 0, lstCutDen, PO_ErrMsg)
@@ -288,7 +288,7 @@ Partial Module CostRecalcModule
             For ix As Integer = 0 To PI_Cutlst.Count - 1
                 ' Cut slips have no header; only the matched lines are marked Upd.
                 For jx As Integer = 0 To lstCutDen.Count - 1
-                    Dim udtCutBd As New CuttingRecords.gtypCut
+                    Dim udtCutBd As New CLS_D63_Cut.gtypCut
                     udtCutBd = lstCutDen(jx)
 
                     If PI_Cutlst(ix).MEI_SEQ = udtCutBd.MEI_SEQ Then
@@ -298,7 +298,7 @@ Partial Module CostRecalcModule
                         udtCutBd.SUR_GENTANKA = PI_Cutlst(ix).SUR_GENTANKA
                         udtCutBd.JUR_GENTANKA = PI_Cutlst(ix).JUR_GENTANKA
 
-                        udtCutBd.KousinSiji = CuttingRecords.enmKouSiji.Upd
+                        udtCutBd.KousinSiji = CLS_D63_Cut.enmKouSiji.Upd
 
                         lstCutDen(jx) = udtCutBd
 
@@ -309,7 +309,7 @@ Partial Module CostRecalcModule
 
 
             ' The completion info list is passed empty.
-            Dim lstKanseiDenInfo As New List(Of CuttingRecords.gtypKanseiDelInfo)
+            Dim lstKanseiDenInfo As New List(Of CLS_D63_Cut.gtypKanseiDelInfo)
             intReturn = _cutData.UpdateOneDenpyo(lstCutDen, lstKanseiDenInfo, strKousinDate, False, PO_ErrMsg)
 
             Select Case intReturn
@@ -344,14 +344,14 @@ Partial Module CostRecalcModule
         '更新情報
         Dim strKousinDate As String
         '生産伝票情報
-        Dim udtPrdDen As ProductionRecords.gtypPrdHd
+        Dim udtPrdDen As CLS_D61_Prd.gtypPrdHd
 
 
         Try
             PO_ErrMsg = ""
             udtPrdDen = Nothing
 
-            strKousinDate = AppGlobals.gcnnMain.GetSvrTime()
+            strKousinDate = FK01.gcnnMain.GetSvrTime()
 
             '対象伝票番号の生産伝票を取得する
             intReturn = _productionData.GetOneDenpyo(PI_PrdHd.DATA_NO, udtPrdDen, PO_ErrMsg, , , ProductMasterDataSet)
@@ -369,7 +369,7 @@ Partial Module CostRecalcModule
                 ' The Z, K and N amount and price pairs are copied to the stored line with the
                 ' same MEI_SEQ.
                 For jx As Integer = 0 To udtPrdDen.Bd.Count - 1
-                    Dim udtPrdBd As New ProductionRecords.gtypPrdBd
+                    Dim udtPrdBd As New CLS_D61_Prd.gtypPrdBd
                     udtPrdBd = udtPrdDen.Bd(jx)
 
                     If PI_PrdHd.Bd(ix).MEI_SEQ = udtPrdBd.MEI_SEQ Then
@@ -380,7 +380,7 @@ Partial Module CostRecalcModule
                         udtPrdBd.N_KIN = PI_PrdHd.Bd(ix).N_KIN
                         udtPrdBd.N_TANKA = PI_PrdHd.Bd(ix).N_TANKA
 
-                        udtPrdBd.KousinSiji = ProductionRecords.enmKouSiji.Upd
+                        udtPrdBd.KousinSiji = CLS_D61_Prd.enmKouSiji.Upd
 
                         udtPrdDen.Bd(jx) = udtPrdBd
 
@@ -390,7 +390,7 @@ Partial Module CostRecalcModule
             Next
 
 
-            udtPrdDen.KousinSiji = ProductionRecords.enmKouSiji.Upd
+            udtPrdDen.KousinSiji = CLS_D61_Prd.enmKouSiji.Upd
 
 
             intReturn = _productionData.UpdateOneDenpyo(udtPrdDen, strKousinDate, False, PO_ErrMsg)
@@ -466,7 +466,7 @@ Partial Module CostRecalcModule
             ' The date column follows gunyZAIKO_KJN: INOUT_YMD for HaitYmd, DEN_YMD otherwise.
             ' Every subquery below repeats this choice, and the joins on MAX_YMD only match while
             ' all of them use the same column.
-            If AppGlobals.gunyZAIKO_KJN = AppDefinitions.InventoryKjnMode.HaitYmd Then
+            If FK01.gunyZAIKO_KJN = FKDef.genmZaikoKjn.HaitYmd Then
                 strSQL.AppendLine("MAX(INOUT_YMD) AS MAX_YMD ")
             Else
                 strSQL.AppendLine("MAX(DEN_YMD) AS MAX_YMD ")
@@ -477,7 +477,7 @@ Partial Module CostRecalcModule
             ' A row is skipped only when both recalculated prices are zero. A row where just one
             ' price is zero still counts, so that zero can reach the master.
             strSQL.AppendLine("NOT(CALC_SUR_GENTANKA=0 AND CALC_JUR_GENTANKA=0) AND ")
-            If AppGlobals.gunyZAIKO_KJN = AppDefinitions.InventoryKjnMode.HaitYmd Then
+            If FK01.gunyZAIKO_KJN = FKDef.genmZaikoKjn.HaitYmd Then
                 ' Both period bounds are inclusive.
                 strSQL.AppendLine("INOUT_YMD >= '" & strKikanFrom & "' AND INOUT_YMD <='" & strKikanTo & "' AND  ")
             Else
@@ -494,7 +494,7 @@ Partial Module CostRecalcModule
             strSQL.AppendLine("SELECT DISTINCT  ")
             strSQL.AppendLine("HIN_CD, ")
             strSQL.AppendLine("DATA_NO, ")
-            If AppGlobals.gunyZAIKO_KJN = AppDefinitions.InventoryKjnMode.HaitYmd Then
+            If FK01.gunyZAIKO_KJN = FKDef.genmZaikoKjn.HaitYmd Then
                 strSQL.AppendLine("INOUT_YMD ")
             Else
                 strSQL.AppendLine("DEN_YMD ")
@@ -502,7 +502,7 @@ Partial Module CostRecalcModule
             strSQL.AppendLine("FROM R31_SOUKO_HIN ")
             strSQL.AppendLine("WHERE ")
             strSQL.AppendLine("NOT(CALC_SUR_GENTANKA=0 AND CALC_JUR_GENTANKA=0) AND ")
-            If AppGlobals.gunyZAIKO_KJN = AppDefinitions.InventoryKjnMode.HaitYmd Then
+            If FK01.gunyZAIKO_KJN = FKDef.genmZaikoKjn.HaitYmd Then
                 strSQL.AppendLine("INOUT_YMD >= '" & strKikanFrom & "' AND INOUT_YMD <='" & strKikanTo & "' AND  ")
             Else
                 strSQL.AppendLine("DEN_YMD >= '" & strKikanFrom & "' AND DEN_YMD <='" & strKikanTo & "' AND  ")
@@ -510,7 +510,7 @@ Partial Module CostRecalcModule
             strSQL.AppendLine("KAISYA_CD ='" & strKaiCd & "' ")
             strSQL.AppendLine(") B ON  ")
             strSQL.AppendLine("B.HIN_CD = A.HIN_CD AND  ")
-            If AppGlobals.gunyZAIKO_KJN = AppDefinitions.InventoryKjnMode.HaitYmd Then
+            If FK01.gunyZAIKO_KJN = FKDef.genmZaikoKjn.HaitYmd Then
                 strSQL.AppendLine("B.INOUT_YMD = A.MAX_YMD  ")
             Else
                 strSQL.AppendLine("B.DEN_YMD = A.MAX_YMD  ")
@@ -521,7 +521,7 @@ Partial Module CostRecalcModule
             strSQL.AppendLine("--商品コード・日付・データNo毎の最大再計算単価を取得（RUI） ")
             strSQL.AppendLine("LEFT JOIN  ")
             strSQL.AppendLine("( ")
-            If AppGlobals.gunyZAIKO_KJN = AppDefinitions.InventoryKjnMode.HaitYmd Then
+            If FK01.gunyZAIKO_KJN = FKDef.genmZaikoKjn.HaitYmd Then
                 ' One slip can have several lines for the same product, so each price is the
                 ' maximum over those lines. The SUR and JUR maxima are taken separately and may
                 ' come from different lines: lines with 300/280 and 310/270 give 310 and 280.
@@ -532,21 +532,21 @@ Partial Module CostRecalcModule
 
             strSQL.AppendLine("WHERE  ")
             strSQL.AppendLine("NOT(CALC_SUR_GENTANKA=0 AND CALC_JUR_GENTANKA=0) AND ")
-            If AppGlobals.gunyZAIKO_KJN = AppDefinitions.InventoryKjnMode.HaitYmd Then
+            If FK01.gunyZAIKO_KJN = FKDef.genmZaikoKjn.HaitYmd Then
                 strSQL.AppendLine("INOUT_YMD >= '" & strKikanFrom & "' AND INOUT_YMD <='" & strKikanTo & "' AND  ")
             Else
                 strSQL.AppendLine("DEN_YMD >= '" & strKikanFrom & "' AND DEN_YMD <='" & strKikanTo & "' AND  ")
             End If
             strSQL.AppendLine("KAISYA_CD ='" & strKaiCd & "' ")
             strSQL.AppendLine("GROUP BY  ")
-            If AppGlobals.gunyZAIKO_KJN = AppDefinitions.InventoryKjnMode.HaitYmd Then
+            If FK01.gunyZAIKO_KJN = FKDef.genmZaikoKjn.HaitYmd Then
                 strSQL.AppendLine(" HIN_CD,INOUT_YMD,DATA_NO ")
             Else
                 strSQL.AppendLine(" HIN_CD,DEN_YMD,DATA_NO ")
             End If
             strSQL.AppendLine(") AS RUI ON  ")
             strSQL.AppendLine("RUI.HIN_CD=C.HIN_CD AND  ")
-            If AppGlobals.gunyZAIKO_KJN = AppDefinitions.InventoryKjnMode.HaitYmd Then
+            If FK01.gunyZAIKO_KJN = FKDef.genmZaikoKjn.HaitYmd Then
                 strSQL.AppendLine("RUI.INOUT_YMD=C.MAX_YMD AND  ")
             Else
                 strSQL.AppendLine("RUI.DEN_YMD=C.MAX_YMD AND  ")
@@ -566,7 +566,7 @@ Partial Module CostRecalcModule
             strSQL.AppendLine("M52.KAISYA_CD ='" & strKaiCd & "'  ")
 
             ' Only a negative RunSql result counts as failure; updating no rows still returns 0.
-            If AppGlobals.gcnnMain.RunSql(strSQL.ToString) < 0 Then
+            If FK01.gcnnMain.RunSql(strSQL.ToString) < 0 Then
                 PO_ErrMsg = "商品マスタの更新に失敗しました（最終仕入単価）"
                 Exit Try
             End If

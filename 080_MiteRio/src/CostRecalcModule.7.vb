@@ -30,8 +30,8 @@ Partial Module CostRecalcModule
             SQL.AppendLine(" SB.INSU, ")
             SQL.AppendLine(" SB.JUR, ")
             SQL.AppendLine(" SB.ZEIOFF, ")
-            SQL.AppendLine(" ROUND(ISNULL(SB.ZEIOFF / NULLIF(SB.INSU,0) ,0)," & AppGlobals.gKetaTANKA_SYOSU_CALC & ") AS SUR_TANKA, ")
-            SQL.AppendLine(" ROUND(ISNULL(SB.ZEIOFF / NULLIF(SB.JUR,0) ,0)," & AppGlobals.gKetaTANKA_SYOSU_CALC & ") AS JUR_TANKA ")
+            SQL.AppendLine(" ROUND(ISNULL(SB.ZEIOFF / NULLIF(SB.INSU,0) ,0)," & FK01.gKetaTANKA_SYOSU_CALC & ") AS SUR_TANKA, ")
+            SQL.AppendLine(" ROUND(ISNULL(SB.ZEIOFF / NULLIF(SB.JUR,0) ,0)," & FK01.gKetaTANKA_SYOSU_CALC & ") AS JUR_TANKA ")
             SQL.AppendLine(" FROM D32_SIR_BD AS SB ")
 
             '最終仕入日付を求める
@@ -40,13 +40,13 @@ Partial Module CostRecalcModule
             SQL.AppendLine(" 	D32.HIN_CD, ")
             SQL.AppendLine(" 	MAX(D31.DEN_YMD) AS MAX_SIR_YMD ")
             SQL.AppendLine(" 	FROM D31_SIR_HD AS D31 ")
-            SQL.AppendLine(" 	INNER JOIN D32_SIR_BD AS D32 ON D32.DATA_NO = D31.DATA_NO AND D32.KAISYA_CD ='" & AppGlobals.gstrKaiCd & "' ")
-            SQL.AppendLine(" 	INNER JOIN C06_DENKU AS C06 ON C06.DENKU_CD = D32.DENKU_CD AND C06.KAISYA_CD ='" & AppGlobals.gstrKaiCd & "' ")
+            SQL.AppendLine(" 	INNER JOIN D32_SIR_BD AS D32 ON D32.DATA_NO = D31.DATA_NO AND D32.KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
+            SQL.AppendLine(" 	INNER JOIN C06_DENKU AS C06 ON C06.DENKU_CD = D32.DENKU_CD AND C06.KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
             SQL.AppendLine(" 	WHERE  ")
             SQL.AppendLine(" 	D32.CHOKUSO_FL = 0 AND  ")
-            SQL.AppendLine(" 	D31.KAKOU_FL = " & M26_DENKU.eKAKOU_FL.MINASI & " AND  ")
+            SQL.AppendLine(" 	D31.KAKOU_FL = " & FKDef.genmKakouFl.Sir & " AND  ")
             SQL.AppendLine(" 	D31.DEN_YMD<='" & MDL_Main.g_strKikanTo & "'  AND  ")
-            SQL.AppendLine(" 	C06.TANKA_UPD_FL <> " & M26_DENKU.eTANKA_UPD_FL.MINASI & " ")
+            SQL.AppendLine(" 	C06.TANKA_UPD_FL <> " & FKDef.genmTankaUpdFl.Nasi & " ")
             SQL.AppendLine(" 	GROUP BY  ")
             SQL.AppendLine(" 	D32.HIN_CD ")
             SQL.AppendLine(" 	) AS S_MAX_SIR_YMD ON SB.HIN_CD = S_MAX_SIR_YMD.HIN_CD ")
@@ -58,25 +58,25 @@ Partial Module CostRecalcModule
             SQL.AppendLine(" 	MAX(D31.DATA_NO) AS MAX_DATA_NO ")
             SQL.AppendLine(" 	FROM ")
             SQL.AppendLine(" 	D31_SIR_HD AS D31 ")
-            SQL.AppendLine(" 	INNER JOIN D32_SIR_BD AS D32 ON D31.DATA_NO = D32.DATA_NO AND D32.KAISYA_CD='" & AppGlobals.gstrKaiCd & "' ")
+            SQL.AppendLine(" 	INNER JOIN D32_SIR_BD AS D32 ON D31.DATA_NO = D32.DATA_NO AND D32.KAISYA_CD='" & FK01.gstrKaiCd & "' ")
             '최종수정일자를 구하기위한 서브쿼리
             SQL.AppendLine(" 	INNER JOIN ( ")
             SQL.AppendLine(" 		SELECT  ")
             SQL.AppendLine(" 		D32.HIN_CD, ")
             SQL.AppendLine(" 		MAX(D31.CHG_YMD) AS MAX_CHG_YMD ")
             SQL.AppendLine(" 		FROM D31_SIR_HD AS D31 ")
-            SQL.AppendLine(" 		INNER JOIN D32_SIR_BD AS D32 ON D32.DATA_NO = D31.DATA_NO AND D32.KAISYA_CD ='" & AppGlobals.gstrKaiCd & "' ")
-            SQL.AppendLine(" 		INNER JOIN C06_DENKU AS C06 ON C06.DENKU_CD = D32.DENKU_CD AND C06.KAISYA_CD ='" & AppGlobals.gstrKaiCd & "' ")
+            SQL.AppendLine(" 		INNER JOIN D32_SIR_BD AS D32 ON D32.DATA_NO = D31.DATA_NO AND D32.KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
+            SQL.AppendLine(" 		INNER JOIN C06_DENKU AS C06 ON C06.DENKU_CD = D32.DENKU_CD AND C06.KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
             SQL.AppendLine(" 		WHERE  ")
             SQL.AppendLine(" 	D32.CHOKUSO_FL = 0 AND  ")
-            SQL.AppendLine(" 		D31.KAKOU_FL = " & M26_DENKU.eKAKOU_FL.MINASI & " AND  ")
+            SQL.AppendLine(" 		D31.KAKOU_FL = " & FKDef.genmKakouFl.Sir & " AND  ")
             SQL.AppendLine(" 		D31.DEN_YMD<='" & MDL_Main.g_strKikanTo & "'  AND  ")
-            SQL.AppendLine(" 		C06.TANKA_UPD_FL <> " & M26_DENKU.eTANKA_UPD_FL.MINASI & " ")
+            SQL.AppendLine(" 		C06.TANKA_UPD_FL <> " & FKDef.genmTankaUpdFl.Nasi & " ")
             SQL.AppendLine(" 		GROUP BY  ")
             SQL.AppendLine(" 		D32.HIN_CD ")
             SQL.AppendLine(" 	) AS S_CHG_YMD ON S_CHG_YMD.HIN_CD =D32.HIN_CD AND S_CHG_YMD.MAX_CHG_YMD=D31.CHG_YMD ")
             SQL.AppendLine(" 	WHERE  ")
-            SQL.AppendLine(" 	D31.KAKOU_FL = " & M26_DENKU.eKAKOU_FL.MINASI & " AND D31.KAISYA_CD ='" & AppGlobals.gstrKaiCd & "' ")
+            SQL.AppendLine(" 	D31.KAKOU_FL = " & FKDef.genmKakouFl.Sir & " AND D31.KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
             SQL.AppendLine(" 	GROUP BY  ")
             SQL.AppendLine(" 	S_CHG_YMD.HIN_CD ")
             SQL.AppendLine(" 	) AS S_MAX_DATA_NO ON S_MAX_DATA_NO.HIN_CD =S_MAX_SIR_YMD.HIN_CD ")
@@ -88,13 +88,13 @@ Partial Module CostRecalcModule
             SQL.AppendLine(" 	D32.DATA_NO, ")
             SQL.AppendLine(" 	MAX(D32.LINE_NO) AS MAX_LINE_NO ")
             SQL.AppendLine(" 	FROM D31_SIR_HD AS D31 ")
-            SQL.AppendLine(" 	INNER JOIN D32_SIR_BD AS D32 ON D32.DATA_NO = D31.DATA_NO AND D32.KAISYA_CD ='" & AppGlobals.gstrKaiCd & "' ")
-            SQL.AppendLine(" 	INNER JOIN C06_DENKU AS C06 ON C06.DENKU_CD = D32.DENKU_CD AND C06.KAISYA_CD ='" & AppGlobals.gstrKaiCd & "' ")
+            SQL.AppendLine(" 	INNER JOIN D32_SIR_BD AS D32 ON D32.DATA_NO = D31.DATA_NO AND D32.KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
+            SQL.AppendLine(" 	INNER JOIN C06_DENKU AS C06 ON C06.DENKU_CD = D32.DENKU_CD AND C06.KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
             SQL.AppendLine(" 	WHERE  ")
             SQL.AppendLine(" 	D32.CHOKUSO_FL = 0 AND  ")
             SQL.AppendLine(" 	D31.KAKOU_FL = 0 AND  ")
             SQL.AppendLine(" 	D31.DEN_YMD<='" & MDL_Main.g_strKikanTo & "'  AND  ")
-            SQL.AppendLine(" 	C06.TANKA_UPD_FL <> " & M26_DENKU.eTANKA_UPD_FL.MINASI & " ")
+            SQL.AppendLine(" 	C06.TANKA_UPD_FL <> " & FKDef.genmTankaUpdFl.Nasi & " ")
             SQL.AppendLine(" 	GROUP BY  ")
             SQL.AppendLine(" 	D32.HIN_CD,D32.DATA_NO ")
             SQL.AppendLine(" 	) AS S_MAX_LINE ON S_MAX_LINE.DATA_NO = S_MAX_DATA_NO.MAX_DATA_NO AND S_MAX_LINE.HIN_CD = S_MAX_DATA_NO.HIN_CD ")
@@ -103,15 +103,15 @@ Partial Module CostRecalcModule
             SQL.AppendLine(" SB.DATA_NO = S_MAX_DATA_NO.MAX_DATA_NO AND  ")
             SQL.AppendLine(" SB.LINE_NO = S_MAX_LINE.MAX_LINE_NO ")
             SQL.AppendLine(" ) AS S_LST_TNK ")
-            SQL.AppendLine(" ON S_LST_TNK.HIN_CD = HN.HIN_CD AND HN.KAISYA_CD ='" & AppGlobals.gstrKaiCd & "'  ")
+            SQL.AppendLine(" ON S_LST_TNK.HIN_CD = HN.HIN_CD AND HN.KAISYA_CD ='" & FK01.gstrKaiCd & "'  ")
             SQL.AppendLine(" WHERE  ")
-            SQL.AppendLine(" HN.GENKA_HOU =" & AppGlobals.GENKA_HOU.LAST_SIR & " AND ")
+            SQL.AppendLine(" HN.GENKA_HOU =" & FKDef.genmGenkaHou.LastSir & " AND ")
             SQL.AppendLine(" NOT(  ")
             SQL.AppendLine(" ROUND(S_LST_TNK.SUR_TANKA, 0)=0 AND ROUND(S_LST_TNK.JUR_TANKA, 0)=0")
             SQL.AppendLine(" ) AND  ")
-            SQL.AppendLine(" HN.KAISYA_CD ='" & AppGlobals.gstrKaiCd & "' ")
+            SQL.AppendLine(" HN.KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
 
-            If AppGlobals.gcnnMain.RunSql(SQL.ToString, 0) < 0 Then
+            If FK01.gcnnMain.RunSql(SQL.ToString, 0) < 0 Then
                 PO_ErrMsg = "商品マスタの更新に失敗しました（最終仕入単価）"
                 Exit Try
             End If
@@ -141,25 +141,25 @@ Partial Module CostRecalcModule
             SQL.AppendLine(" LEFT JOIN( ")
             SQL.AppendLine(" SELECT  ")
             SQL.AppendLine(" HIN_CD, ")
-            SQL.AppendLine(" ROUND(ISNULL(SUM(ZEIOFF)  / NULLIF(SUM(SUR) ,0) ,0)," & AppGlobals.gKetaTANKA_SYOSU_CALC & ") AS SUR_TANKA, ")
-            SQL.AppendLine(" ROUND(ISNULL(SUM(ZEIOFF)  / NULLIF(SUM(JUR) ,0) ,0)," & AppGlobals.gKetaTANKA_SYOSU_CALC & ") AS JUR_TANKA ")
+            SQL.AppendLine(" ROUND(ISNULL(SUM(ZEIOFF)  / NULLIF(SUM(SUR) ,0) ,0)," & FK01.gKetaTANKA_SYOSU_CALC & ") AS SUR_TANKA, ")
+            SQL.AppendLine(" ROUND(ISNULL(SUM(ZEIOFF)  / NULLIF(SUM(JUR) ,0) ,0)," & FK01.gKetaTANKA_SYOSU_CALC & ") AS JUR_TANKA ")
             SQL.AppendLine(" FROM  ")
             SQL.AppendLine(" R31_SOUKO_HIN AS R31 ")
             SQL.AppendLine(" WHERE  ")
-            SQL.AppendLine(" INOUT_YMD >= '" & AppGlobals.gunyZAIKO_KAISI_YMD & "' AND INOUT_YMD <='" & MDL_Main.g_strKikanTo & "' AND KAISYA_CD ='" & AppGlobals.gstrKaiCd & "' ")
+            SQL.AppendLine(" INOUT_YMD >= '" & FK01.gunyZAIKO_KAISI_YMD & "' AND INOUT_YMD <='" & MDL_Main.g_strKikanTo & "' AND KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
             SQL.AppendLine(" GROUP BY  ")
             SQL.AppendLine(" HIN_CD ")
             SQL.AppendLine(" ) AS S_SOUKO_MOVING_AVG ")
-            SQL.AppendLine(" ON S_SOUKO_MOVING_AVG.HIN_CD = HN.HIN_CD AND HN.KAISYA_CD ='" & AppGlobals.gstrKaiCd & "'  ")
+            SQL.AppendLine(" ON S_SOUKO_MOVING_AVG.HIN_CD = HN.HIN_CD AND HN.KAISYA_CD ='" & FK01.gstrKaiCd & "'  ")
             SQL.AppendLine(" WHERE  ")
-            SQL.AppendLine(" HN.GENKA_HOU =" & AppGlobals.GENKA_HOU.SOUKO_MOVING_AVG & " AND ")
+            SQL.AppendLine(" HN.GENKA_HOU =" & FKDef.genmGenkaHou.SoukoMovingAvg & " AND ")
             SQL.AppendLine(" NOT(  ")
             SQL.AppendLine(" ROUND(S_SOUKO_MOVING_AVG.SUR_TANKA, 0)=0 AND ")
             SQL.AppendLine(" ROUND(S_SOUKO_MOVING_AVG.JUR_TANKA, 0)=0 ")
             SQL.AppendLine(" ) AND ")
-            SQL.AppendLine(" HN.KAISYA_CD ='" & AppGlobals.gstrKaiCd & "' ")
+            SQL.AppendLine(" HN.KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
 
-            If AppGlobals.gcnnMain.RunSql(SQL.ToString, 0) < 0 Then
+            If FK01.gcnnMain.RunSql(SQL.ToString, 0) < 0 Then
                 PO_ErrMsg = "商品マスタの更新に失敗しました（移動平均単価）"
                 Exit Try
             End If
@@ -182,8 +182,8 @@ Partial Module CostRecalcModule
             PO_ErrMsg = ""
             SQL.Length = 0
             SQL.AppendLine(" UPDATE M52_HIN SET ")
-            SQL.AppendLine(" SUR_ZAI_TNK = ROUND(S_MONTHLY_TNK.SUR_ZAIKO_TANKA," & AppGlobals.gKetaTANKA_SYOSU_CALC & "), ")
-            SQL.AppendLine(" JUR_ZAI_TNK = ROUND(S_MONTHLY_TNK.JUR_ZAIKO_TANKA," & AppGlobals.gKetaTANKA_SYOSU_CALC & ") ")
+            SQL.AppendLine(" SUR_ZAI_TNK = ROUND(S_MONTHLY_TNK.SUR_ZAIKO_TANKA," & FK01.gKetaTANKA_SYOSU_CALC & "), ")
+            SQL.AppendLine(" JUR_ZAI_TNK = ROUND(S_MONTHLY_TNK.JUR_ZAIKO_TANKA," & FK01.gKetaTANKA_SYOSU_CALC & ") ")
             SQL.AppendLine(" FROM M52_HIN AS M52 ")
             SQL.AppendLine(" LEFT JOIN ( ")
             SQL.AppendLine(" SELECT  ")
@@ -191,18 +191,18 @@ Partial Module CostRecalcModule
             SQL.AppendLine(" M65.SUR_ZAIKO_TANKA, ")
             SQL.AppendLine(" M65.JUR_ZAIKO_TANKA ")
             SQL.AppendLine(" FROM M65_HIN_ZAIKO_TNK AS M65 ")
-            SQL.AppendLine(" LEFT JOIN M52_HIN AS M52 ON M52.HIN_CD=M65.HIN_CD AND M52.KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' ")
+            SQL.AppendLine(" LEFT JOIN M52_HIN AS M52 ON M52.HIN_CD=M65.HIN_CD AND M52.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             SQL.AppendLine(" WHERE  ")
-            SQL.AppendLine(" M65.ZAIKO_YM ='" & PI_ZaikoYm & "' AND M65.KAISYA_CD='" & AppGlobals.gstrKaiCd & "' AND M52.GENKA_HOU =" & M52_HIN.eGENKA_HOU.MONTHLY_SOUKO_AVG & " ")
+            SQL.AppendLine(" M65.ZAIKO_YM ='" & PI_ZaikoYm & "' AND M65.KAISYA_CD='" & FK01.gstrKaiCd & "' AND M52.GENKA_HOU =" & FKDef.genmGenkaHou.MonthlySoukoAve & " ")
             SQL.AppendLine(" ) AS S_MONTHLY_TNK ON S_MONTHLY_TNK.HIN_CD=M52.HIN_CD  ")
             SQL.AppendLine(" WHERE  ")
             SQL.AppendLine(" NOT(  ")
             SQL.AppendLine(" ROUND(S_MONTHLY_TNK.SUR_ZAIKO_TANKA, 0)=0 AND ")
             SQL.AppendLine(" ROUND(S_MONTHLY_TNK.JUR_ZAIKO_TANKA, 0)=0 ")
             SQL.AppendLine(" )AND  ")
-            SQL.AppendLine(" M52.KAISYA_CD ='" & AppGlobals.gstrKaiCd & "' AND M52.GENKA_HOU =" & M52_HIN.eGENKA_HOU.MONTHLY_SOUKO_AVG & "  ")
+            SQL.AppendLine(" M52.KAISYA_CD ='" & FK01.gstrKaiCd & "' AND M52.GENKA_HOU =" & FKDef.genmGenkaHou.MonthlySoukoAve & "  ")
 
-            If AppGlobals.gcnnMain.RunSql(SQL.ToString, 0) < 0 Then
+            If FK01.gcnnMain.RunSql(SQL.ToString, 0) < 0 Then
                 PO_ErrMsg = "商品マスタの更新に失敗しました（月別総平均）"
                 Exit Try
             End If
@@ -230,10 +230,10 @@ Partial Module CostRecalcModule
                                          ByRef PO_ErrMsg As String) As Integer
         Dim SQL As New StringBuilder()
         Dim iRtn As Integer = -255
-        Dim frmwk As ProgressDialog = Nothing
+        Dim frmwk As FRM_COM09_001 = Nothing
 
         Try
-            frmwk = New ProgressDialog(PI_OwnerForm, True, {PI_NoticeMsg})
+            frmwk = New FRM_COM09_001(PI_OwnerForm, True, {PI_NoticeMsg})
 
             PO_ErrMsg = ""
             SQL.Length = 0
@@ -261,9 +261,9 @@ Partial Module CostRecalcModule
             SQL.AppendLine("  ")
             SQL.AppendLine(" WHERE  ")
             SQL.AppendLine(" PRD_HD.START_YMD >= '" & PI_DenYmdFr & "' AND PRD_HD.START_YMD <= '" & PI_DenYmdTo & "' AND  ")
-            SQL.AppendLine(" PRD_HD.KAISYA_CD ='" & AppGlobals.gstrKaiCd & "' ")
+            SQL.AppendLine(" PRD_HD.KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
 
-            If AppGlobals.gcnnMain.RunSql(SQL.ToString, 0) < 0 Then
+            If FK01.gcnnMain.RunSql(SQL.ToString, 0) < 0 Then
                 PO_ErrMsg = "生産ﾍｯﾀﾞの金額を更新に失敗"
                 Exit Try
             End If
@@ -280,13 +280,13 @@ Partial Module CostRecalcModule
             SQL.Length = 0
             SQL.AppendLine(" UPDATE D61_PRD_HD ")
             SQL.AppendLine(" SET  ")
-            SQL.AppendLine(" SUR_TANKA = ISNULL(ROUND(KIN / NULLIF(INSU, 0)," & AppGlobals.gKetaTANKA_SYOSU_CALC & "),0), ")
-            SQL.AppendLine(" JUR_TANKA = ISNULL(ROUND(KIN / NULLIF(JUR, 0)," & AppGlobals.gKetaTANKA_SYOSU_CALC & "),0) ")
+            SQL.AppendLine(" SUR_TANKA = ISNULL(ROUND(KIN / NULLIF(INSU, 0)," & FK01.gKetaTANKA_SYOSU_CALC & "),0), ")
+            SQL.AppendLine(" JUR_TANKA = ISNULL(ROUND(KIN / NULLIF(JUR, 0)," & FK01.gKetaTANKA_SYOSU_CALC & "),0) ")
             SQL.AppendLine(" WHERE  ")
             SQL.AppendLine(" START_YMD >= '" & PI_DenYmdFr & "' AND START_YMD <= '" & PI_DenYmdTo & "' AND  ")
-            SQL.AppendLine(" KAISYA_CD ='" & AppGlobals.gstrKaiCd & "' ")
+            SQL.AppendLine(" KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
 
-            If AppGlobals.gcnnMain.RunSql(SQL.ToString, 0) < 0 Then
+            If FK01.gcnnMain.RunSql(SQL.ToString, 0) < 0 Then
                 PO_ErrMsg = "生産ﾍｯﾀﾞ員数単価・重量単価を更新に失敗"
                 Exit Try
             End If
@@ -311,9 +311,9 @@ Partial Module CostRecalcModule
             SQL.AppendLine(" PH.KAISYA_CD = R31.KAISYA_CD ")
             SQL.AppendLine(" WHERE  ")
             SQL.AppendLine(" R31.INOUT_YMD >= '" & PI_DenYmdFr & "' AND R31.INOUT_YMD <= '" & PI_DenYmdTo & "' AND  ")
-            SQL.AppendLine(" R31.KAISYA_CD ='" & AppGlobals.gstrKaiCd & "' ")
+            SQL.AppendLine(" R31.KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
 
-            If AppGlobals.gcnnMain.RunSql(SQL.ToString, 0) < 0 Then
+            If FK01.gcnnMain.RunSql(SQL.ToString, 0) < 0 Then
                 PO_ErrMsg = "倉庫商品累計に更新に失敗（完成品金額）"
                 Exit Try
             End If
@@ -358,7 +358,7 @@ Partial Module CostRecalcModule
             PO_ErrMsg = ""
             SQL.Length = 0
             SQL.AppendLine(" DELETE FROM WF10_RUIKEI ")
-            If AppGlobals.gcnnMain.RunSql(SQL.ToString(), 0) < 0 Then
+            If FK01.gcnnMain.RunSql(SQL.ToString(), 0) < 0 Then
                 PO_ErrMsg = "累計ワークの失敗しました"
                 Exit Try
             End If
@@ -384,7 +384,7 @@ Partial Module CostRecalcModule
             SQL.AppendLine(" ZEIOFF ")
             SQL.AppendLine(" ) ")
             SQL.AppendLine(" SELECT  ")
-            SQL.AppendLine(" '" & AppGlobals.gstrKaiCd & "', ")
+            SQL.AppendLine(" '" & FK01.gstrKaiCd & "', ")
             SQL.AppendLine(" SOUKO_CD, ")
             SQL.AppendLine(" HIN_CD, ")
             SQL.AppendLine(" '" & strMkuri & "' AS DEN_YMD, ")
@@ -400,12 +400,12 @@ Partial Module CostRecalcModule
             SQL.AppendLine(" SUM(ZEIOFF) AS ZEIOFF ")
             SQL.AppendLine(" FROM R31_SOUKO_HIN ")
             SQL.AppendLine(" WHERE  ")
-            If AppGlobals.gunyZAIKO_KJN = AppGlobals.ZAIKO_KJN.DEN_YMD Then
-                SQL.AppendLine(" DEN_YMD >='" & AppGlobals.gunyZAIKO_KAISI_YMD & "' AND DEN_YMD <='" & strMkuri & "' AND ")
+            If FK01.gunyZAIKO_KJN = FKDef.genmZaikoKjn.DenYmd Then
+                SQL.AppendLine(" DEN_YMD >='" & FK01.gunyZAIKO_KAISI_YMD & "' AND DEN_YMD <='" & strMkuri & "' AND ")
             Else
-                SQL.AppendLine(" INOUT_YMD >='" & AppGlobals.gunyZAIKO_KAISI_YMD & "' AND INOUT_YMD <='" & strMkuri & "' AND ")
+                SQL.AppendLine(" INOUT_YMD >='" & FK01.gunyZAIKO_KAISI_YMD & "' AND INOUT_YMD <='" & strMkuri & "' AND ")
             End If
-            SQL.AppendLine(" KAISYA_CD ='" & AppGlobals.gstrKaiCd & "' ")
+            SQL.AppendLine(" KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
             SQL.AppendLine(" GROUP BY  ")
             SQL.AppendLine(" SOUKO_CD, ")
             SQL.AppendLine(" HIN_CD ")
@@ -415,7 +415,7 @@ Partial Module CostRecalcModule
             SQL.AppendLine(" R31.SOUKO_CD, ")
             SQL.AppendLine(" R31.HIN_CD, ")
             SQL.AppendLine(" R31.DEN_YMD, ")
-            If AppGlobals.gunyZAIKO_KJN = AppGlobals.ZAIKO_KJN.DEN_YMD Then
+            If FK01.gunyZAIKO_KJN = FKDef.genmZaikoKjn.DenYmd Then
                 SQL.AppendLine(" R31.DEN_YMD, ")
             Else
                 SQL.AppendLine(" R31.INOUT_YMD, ")
@@ -432,16 +432,16 @@ Partial Module CostRecalcModule
             SQL.AppendLine(" FROM R31_SOUKO_HIN AS R31 ")
             SQL.AppendLine(" LEFT JOIN C06_DENKU AS C06 ON ")
             SQL.AppendLine(" C06.DENKU_CD = R31.DENKU_CD AND ")
-            SQL.AppendLine(" C06.KAISYA_CD ='" & AppGlobals.gstrKaiCd & "' ")
+            SQL.AppendLine(" C06.KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
             SQL.AppendLine(" WHERE  ")
-            If AppGlobals.gunyZAIKO_KJN = AppGlobals.ZAIKO_KJN.DEN_YMD Then
+            If FK01.gunyZAIKO_KJN = FKDef.genmZaikoKjn.DenYmd Then
                 SQL.AppendLine(" R31.DEN_YMD >='" & PI_KikanFrom & "' AND R31.DEN_YMD <='" & PI_KikanTo & "' AND ")
             Else
                 SQL.AppendLine(" R31.INOUT_YMD >='" & PI_KikanFrom & "' AND R31.INOUT_YMD <='" & PI_KikanTo & "' AND ")
             End If
-            SQL.AppendLine(" R31.KAISYA_CD ='" & AppGlobals.gstrKaiCd & "' ")
+            SQL.AppendLine(" R31.KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
 
-            If AppGlobals.gcnnMain.RunSql(SQL.ToString(), 0) < 0 Then
+            If FK01.gcnnMain.RunSql(SQL.ToString(), 0) < 0 Then
                 PO_ErrMsg = "累計ワークの追加に失敗しました"
                 Exit Try
             End If

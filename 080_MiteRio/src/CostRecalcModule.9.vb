@@ -18,7 +18,7 @@ Partial Module CostRecalcModule
             ' Single quotes are doubled because both values are pasted into SQL string literals. A
             ' value containing a quote would otherwise end the literal early.
             Dim strMntYmd As String = Replace(PI_MntYmd, "'", "''")
-            Dim strKaiCd As String = Replace(AppGlobals.gstrKaiCd, "'", "''")
+            Dim strKaiCd As String = Replace(FK01.gstrKaiCd, "'", "''")
 
             '切断ボディ
             sbSql.Length = 0
@@ -39,7 +39,7 @@ Partial Module CostRecalcModule
             sbSql.AppendLine("　BD.KAISYA_CD='" & strKaiCd & "' ")
             ' Only a negative return from RunSql counts as failure, so updating zero rows still
             ' lets the next step run.
-            If AppGlobals.gcnnMain.RunSql(sbSql.ToString(), 0) < 0 Then
+            If FK01.gcnnMain.RunSql(sbSql.ToString(), 0) < 0 Then
                 PO_ErrMsg = "切断ﾎﾞﾃﾞｨの更新に失敗しました"
                 Exit Try
             End If
@@ -103,7 +103,7 @@ Partial Module CostRecalcModule
             sbSql.AppendLine("　 ")
             sbSql.AppendLine("　WHERE  ")
             sbSql.AppendLine("　R31.DEN_BNR_CD='D' AND R31.KAISYA_CD ='" & strKaiCd & "' ")
-            If AppGlobals.gcnnMain.RunSql(sbSql.ToString(), 0) < 0 Then
+            If FK01.gcnnMain.RunSql(sbSql.ToString(), 0) < 0 Then
                 PO_ErrMsg = "倉庫商品累計の更新に失敗しました（切断）"
                 Exit Try
             End If
@@ -129,7 +129,7 @@ Partial Module CostRecalcModule
         Try
             PO_ErrMsg = ""
             Dim strMntYmd As String = Replace(PI_MntYmd, "'", "''")
-            Dim strKaiCd As String = Replace(AppGlobals.gstrKaiCd, "'", "''")
+            Dim strKaiCd As String = Replace(FK01.gstrKaiCd, "'", "''")
 
             '加工ヘッダ
             sbSql.Length = 0
@@ -145,7 +145,7 @@ Partial Module CostRecalcModule
             sbSql.AppendLine("　WK.DEN_BNR_CD ='K' AND ")
             sbSql.AppendLine("　WK.DATA_NO =HD.DATA_NO AND ")
             sbSql.AppendLine("　HD.KAISYA_CD='" & strKaiCd & "' ")
-            If AppGlobals.gcnnMain.RunSql(sbSql.ToString(), 0) < 0 Then
+            If FK01.gcnnMain.RunSql(sbSql.ToString(), 0) < 0 Then
                 PO_ErrMsg = "加工ﾍｯﾀﾞの更新に失敗しました"
                 Exit Try
             End If
@@ -166,7 +166,7 @@ Partial Module CostRecalcModule
             sbSql.AppendLine("　WK.DATA_NO =ZAI.DATA_NO AND ")
             sbSql.AppendLine("　WK.MEI_SEQ=ZAI.MEI_SEQ AND ")
             sbSql.AppendLine("　ZAI.KAISYA_CD='" & strKaiCd & "' ")
-            If AppGlobals.gcnnMain.RunSql(sbSql.ToString(), 0) < 0 Then
+            If FK01.gcnnMain.RunSql(sbSql.ToString(), 0) < 0 Then
                 PO_ErrMsg = "加工材料の更新に失敗しました"
                 Exit Try
             End If
@@ -219,7 +219,7 @@ Partial Module CostRecalcModule
             sbSql.AppendLine("　R31.KAISYA_CD ='" & strKaiCd & "' ")
             sbSql.AppendLine("　WHERE  ")
             sbSql.AppendLine("　R31.DEN_BNR_CD='K' AND R31.KAISYA_CD ='" & strKaiCd & "' ")
-            If AppGlobals.gcnnMain.RunSql(sbSql.ToString(), 0) < 0 Then
+            If FK01.gcnnMain.RunSql(sbSql.ToString(), 0) < 0 Then
                 PO_ErrMsg = "倉庫商品累計の更新に失敗しました（加工材料）"
                 Exit Try
             End If
@@ -243,7 +243,7 @@ Partial Module CostRecalcModule
         Try
             PO_ErrMsg = ""
             Dim strMntYmd As String = Replace(PI_MntYmd, "'", "''")
-            Dim strKaiCd As String = Replace(AppGlobals.gstrKaiCd, "'", "''")
+            Dim strKaiCd As String = Replace(FK01.gstrKaiCd, "'", "''")
 
             '加工ヘッダ
             sbSql.Length = 0
@@ -258,7 +258,7 @@ Partial Module CostRecalcModule
             sbSql.AppendLine("　WK.DEN_BNR_CD ='K' AND ")
             sbSql.AppendLine("　WK.DATA_NO =HD.DATA_NO AND ")
             sbSql.AppendLine("　HD.KAISYA_CD='" & strKaiCd & "' ")
-            If AppGlobals.gcnnMain.RunSql(sbSql.ToString(), 0) < 0 Then
+            If FK01.gcnnMain.RunSql(sbSql.ToString(), 0) < 0 Then
                 PO_ErrMsg = "加工ﾍｯﾀﾞの更新に失敗しました"
                 Exit Try
             End If
@@ -281,7 +281,7 @@ Partial Module CostRecalcModule
             sbSql.AppendLine("　WK.DENKU_CD =BD.DENKU_CD AND ")
             sbSql.AppendLine("　WK.MEI_SEQ=BD.MEI_SEQ AND ")
             sbSql.AppendLine("　BD.KAISYA_CD='" & strKaiCd & "' ")
-            If AppGlobals.gcnnMain.RunSql(sbSql.ToString(), 0) < 0 Then
+            If FK01.gcnnMain.RunSql(sbSql.ToString(), 0) < 0 Then
                 PO_ErrMsg = "加工ﾎﾞﾃﾞｨの更新に失敗しました"
                 Exit Try
             End If
@@ -329,7 +329,7 @@ Partial Module CostRecalcModule
             sbSql.AppendLine("　R31.KAISYA_CD ='" & strKaiCd & "' ")
             sbSql.AppendLine("　WHERE  ")
             sbSql.AppendLine("　R31.DEN_BNR_CD='K' AND R31.KAISYA_CD ='" & strKaiCd & "' ")
-            If AppGlobals.gcnnMain.RunSql(sbSql.ToString(), 0) < 0 Then
+            If FK01.gcnnMain.RunSql(sbSql.ToString(), 0) < 0 Then
                 PO_ErrMsg = "倉庫商品累計の更新に失敗しました（加工ボディ）"
                 Exit Try
             End If
@@ -416,8 +416,8 @@ Partial Module CostRecalcModule
         Public GENTANKA_Old As Decimal
         Public GENKA_Old As Decimal
 
-        Public Hin_GENKA_HOU As AppDefinitions.genmGenkaHou
-        Public Hin_KNG_HSU_FL As AppDefinitions.genmKngHsuFl
+        Public Hin_GENKA_HOU As FKDef.genmGenkaHou
+        Public Hin_KNG_HSU_FL As FKDef.genmKngHsuFl
 
         ''' <summary>
         ''' NeedKousinFl and KousinKaisuu start at False and 0 after Initialize.
@@ -447,8 +447,8 @@ Partial Module CostRecalcModule
             Me.GENTANKA_Old = 0
             Me.GENKA_Old = 0
 
-            Me.Hin_GENKA_HOU = AppDefinitions.genmGenkaHou.StandardCost
-            Me.Hin_KNG_HSU_FL = AppDefinitions.genmKngHsuFl.Down
+            Me.Hin_GENKA_HOU = FKDef.genmGenkaHou.StandardCost
+            Me.Hin_KNG_HSU_FL = FKDef.genmKngHsuFl.Down
             Me.NeedKousinFl = False
             Me.KousinKaisuu = 0
         End Sub
@@ -478,7 +478,7 @@ Partial Module CostRecalcModule
         Public NOT_RECALC_GENKA_FL As Integer      '                原価計算対象ﾌﾗｸﾞ
         Public SUR_TANKA_ZEIOFF As Decimal      '                数量単価(税抜）
         Public JUR_TANKA_ZEIOFF As Decimal      '                重量単価(税抜）
-        Public Hin_GENKA_HOU As AppDefinitions.genmGenkaHou
+        Public Hin_GENKA_HOU As FKDef.genmGenkaHou
         Public TANKA_Old As Decimal
         Public KIN_Old As Decimal
         Public NeedKousinFl As Boolean
@@ -505,7 +505,7 @@ Partial Module CostRecalcModule
             Me.SUR_TANKA_ZEIOFF = 0                      '                数量単価(税抜）
             Me.JUR_TANKA_ZEIOFF = 0                      '                重量単価(税抜）
 
-            Me.Hin_GENKA_HOU = AppDefinitions.genmGenkaHou.StandardCost
+            Me.Hin_GENKA_HOU = FKDef.genmGenkaHou.StandardCost
 
             Me.TANKA_Old = 0                      '                単価
             Me.KIN_Old = 0                      '                金額
@@ -556,7 +556,7 @@ Partial Module CostRecalcModule
         Public SUR_GENTANKA_ZEIOFF As Decimal    '           数量原単価
         Public JUR_GENTANKA_ZEIOFF As Decimal    '           重量原単価
         Public LOT_RENBAN As Integer      '           ロット連番
-        Public Hin_GENKA_HOU As AppDefinitions.genmGenkaHou
+        Public Hin_GENKA_HOU As FKDef.genmGenkaHou
         Public GENTANKA_Old As Decimal      '           原単価
         Public GENKA_Old As Decimal
         Public NeedKousinFl As Boolean
@@ -579,7 +579,7 @@ Partial Module CostRecalcModule
             Me.JUR_GENTANKA_ZEIOFF = 0    '           重量原単価
             Me.LOT_RENBAN = 0      '           ロット連番
 
-            Me.Hin_GENKA_HOU = AppDefinitions.genmGenkaHou.StandardCost
+            Me.Hin_GENKA_HOU = FKDef.genmGenkaHou.StandardCost
 
             Me.GENTANKA_Old = 0      '           原単価
             Me.GENKA_Old = 0
@@ -594,8 +594,8 @@ Partial Module CostRecalcModule
         Public DEN_YMD As String      '伝票日付
         Public DEN_NO As Integer      '伝票Ｎｏ
         Public TOKSK_CD As String    '当社請求先
-        Public TAX_PROC_FL As AppDefinitions.genmTaxProcFl '税処理区分
-        Public TAX_HSU_FL As AppDefinitions.genmTaxHsuFl   '税端数区分
+        Public TAX_PROC_FL As FKDef.genmTaxProcFl '税処理区分
+        Public TAX_HSU_FL As FKDef.genmTaxHsuFl   '税端数区分
         ''' <summary>
         ''' As with IssueHeader, copies of a typUriHd share one Bd list, and a changed typUriBd item
         ''' must be written back to take effect.
@@ -608,8 +608,8 @@ Partial Module CostRecalcModule
             Me.DEN_YMD = ""      '伝票日付
             Me.DEN_NO = 0      '伝票Ｎｏ
             Me.TOKSK_CD = ""    '当社請求先 
-            Me.TAX_PROC_FL = AppDefinitions.genmTaxProcFl.SeiqSoto
-            Me.TAX_HSU_FL = AppDefinitions.genmTaxHsuFl.Down
+            Me.TAX_PROC_FL = FKDef.genmTaxProcFl.SeiqSoto
+            Me.TAX_HSU_FL = FKDef.genmTaxHsuFl.Down
             Me.Bd = New List(Of typUriBd)
             Me.Bd.Clear()
             Me.NeedKousinFl = False

@@ -5,10 +5,10 @@ Partial Module CostRecalcModule
     Private _inventoryTable As DataTable
     Private _cumulativeDataSet As DataSet
 
-    Private _nyushukkoData As ReceiptIssueRecords
-    Private _cutData As CuttingRecords
+    Private _nyushukkoData As CLS_D41_Nsk
+    Private _cutData As CLS_D63_Cut
     Private m_clsUri As CLS_D11_Uri
-    Private _productionData As ProductionRecords
+    Private _productionData As CLS_D61_Prd
     Private m_clsMac As CLS_D65_Mac
 
     Private m_LstInsertWk_Nsk As List(Of typInsertWk)
@@ -35,9 +35,9 @@ Partial Module CostRecalcModule
         Dim Ds1 As DataSet = Nothing
         Dim Ret As Com01Def.Com01Err
         Dim bCommited As Boolean = False
-        Dim cfrm As ProgressDialog = Nothing
-        Dim dtYukoDateFrom As DateTime = DateConverter.Com06_ToDate(g_strKikanFrom, DateConverter.DATESTR_TYPE.YMD)
-        Dim dtYukoDateTo As DateTime = DateConverter.Com06_ToDate(g_strKikanTo, DateConverter.DATESTR_TYPE.YMD)
+        Dim cfrm As FRM_COM09_001 = Nothing
+        Dim dtYukoDateFrom As DateTime = Com06.Com06_ToDate(g_strKikanFrom, Com06.DATESTR_TYPE.YMD)
+        Dim dtYukoDateTo As DateTime = Com06.Com06_ToDate(g_strKikanTo, Com06.DATESTR_TYPE.YMD)
         ' Both ends count, so a From and To ten days apart give 11 passes of the day loop. If To
         ' is before From the count is zero or less and no day is recalculated.
         Dim KikanDayCount As Integer = DateDiff(DateInterval.DayOfYear, dtYukoDateFrom, dtYukoDateTo) + 1
@@ -49,10 +49,10 @@ Partial Module CostRecalcModule
             PO_ErrMsg = ""
 
             ' ---- インスタンス生成 --------------------------------------------------
-            _cutData = New CuttingRecords(gcnnMain)             ' インスタンスの生成
-            _nyushukkoData = New ReceiptIssueRecords(gcnnMain)             ' インスタンスの生成
+            _cutData = New CLS_D63_Cut(gcnnMain)             ' インスタンスの生成
+            _nyushukkoData = New CLS_D41_Nsk(gcnnMain)             ' インスタンスの生成
             m_clsUri = New CLS_D11_Uri(gcnnMain)             ' インスタンスの生成
-            _productionData = New ProductionRecords(gcnnMain)             ' インスタンスの生成
+            _productionData = New CLS_D61_Prd(gcnnMain)             ' インスタンスの生成
             m_clsMac = New CLS_D65_Mac(gcnnMain)             ' インスタンスの生成
 
             ' The lists are rebuilt on every call so rows gathered by an earlier run are not
@@ -70,7 +70,7 @@ Partial Module CostRecalcModule
             m_LstInsertWk_MacBd = New List(Of typInsertWk)
             m_LstInsertWk_MacBd.Clear()
 
-            cfrm = New ProgressDialog(PI_OwnerForm, True, {PI_NoticeMsg})
+            cfrm = New FRM_COM09_001(PI_OwnerForm, True, {PI_NoticeMsg})
 
             ' In warehouse-average-only mode the monthly prices are not read, and _inventoryTable
             ' keeps whatever it held before.

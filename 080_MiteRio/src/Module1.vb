@@ -32,7 +32,7 @@ Partial Module CostRecalcModule
         Dim Z_KIN As Decimal                  '前回金額
         Dim K_KIN As Decimal                  '金額
         Dim N_KIN As Decimal                  '次回金額
-        Dim Hin_GENKA_HOU As AppDefinitions.genmGenkaHou   '製品原価計算方法
+        Dim Hin_GENKA_HOU As FKDef.genmGenkaHou   '製品原価計算方法
         '自分の内部管理用
         Dim LOT_RENBAN As Integer             'ﾛｯﾄ連番
         ''' <summary>
@@ -73,7 +73,7 @@ Partial Module CostRecalcModule
             Z_KIN = 0                           '前回金額
             K_KIN = 0                           '金額
             N_KIN = 0                           '次回金額
-            Hin_GENKA_HOU = AppDefinitions.genmGenkaHou.StandardCost    '製品原価計算方法
+            Hin_GENKA_HOU = FKDef.genmGenkaHou.StandardCost    '製品原価計算方法
             LOT_RENBAN = 0                      'ロット連番
             Z_TANKA_Old = 0                     '前回単価（変更チェック用）
             K_TANKA_Old = 0                     '単価（変更チェック用）
@@ -152,11 +152,11 @@ Partial Module CostRecalcModule
         Dim G_TANKA_KBN As String            '原価単価区分
         Dim GENTANKA As Decimal               'GENTANKA
         Dim GENKA As Decimal  '原価
-        Dim Hin_KNG_HSU_FL As AppDefinitions.genmKngHsuFl    '金額端数処理区分
+        Dim Hin_KNG_HSU_FL As FKDef.genmKngHsuFl    '金額端数処理区分
         Dim NOT_RECALC_GENKA_FL As Integer    '原価再計算不一致許容 0～　
         Dim SUR_GENTANKA As Decimal
         Dim JUR_GENTANKA As Decimal
-        Dim Hin_GENKA_HOU As AppDefinitions.genmGenkaHou   '製品原価計算方法
+        Dim Hin_GENKA_HOU As FKDef.genmGenkaHou   '製品原価計算方法
 
         '自分の内部管理用
         Dim GENTANKA_Old As Decimal           '原単価　（変更チェック用）
@@ -181,11 +181,11 @@ Partial Module CostRecalcModule
             G_TANKA_KBN = ""
             GENTANKA = 0
             GENKA = 0
-            Hin_KNG_HSU_FL = AppDefinitions.genmKngHsuFl.UpDown
+            Hin_KNG_HSU_FL = FKDef.genmKngHsuFl.UpDown
             NOT_RECALC_GENKA_FL = 0
             SUR_GENTANKA = 0
             JUR_GENTANKA = 0
-            Hin_GENKA_HOU = AppDefinitions.genmGenkaHou.StandardCost
+            Hin_GENKA_HOU = FKDef.genmGenkaHou.StandardCost
             GENTANKA_Old = 0
             GENKA_Old = 0
             NeedKousinFl = False
@@ -215,7 +215,7 @@ Partial Module CostRecalcModule
         Dim NOT_RECALC_GENKA_FL As Integer
         Dim SUR_GENTANKA As Decimal
         Dim JUR_GENTANKA As Decimal
-        Dim Hin_GENKA_HOU As AppDefinitions.genmGenkaHou   '製品原価計算方法
+        Dim Hin_GENKA_HOU As FKDef.genmGenkaHou   '製品原価計算方法
         '自分の内部管理用
         Dim GENTANKA_Old As Decimal           '原単価　（変更チェック用）
         Dim GENKA_Old As Decimal                '原価　（変更チェック用）
@@ -242,7 +242,7 @@ Partial Module CostRecalcModule
             NOT_RECALC_GENKA_FL = 0
             SUR_GENTANKA = 0
             JUR_GENTANKA = 0
-            Hin_GENKA_HOU = AppDefinitions.genmGenkaHou.StandardCost    '製品原価計算方法
+            Hin_GENKA_HOU = FKDef.genmGenkaHou.StandardCost    '製品原価計算方法
             GENTANKA_Old = 0                '原単価　（変更チェック用）
             GENKA_Old = 0                       '原価　（変更チェック用）
             NeedKousinFl = False
@@ -256,7 +256,7 @@ Partial Module CostRecalcModule
         Dim DEN_YMD As String                       '伝票日付
         Dim KANRYO_YMD As String                    '完了日付
         Dim DEN_NO As Integer                       '伝票№
-        Dim SCRAP_FL As AppDefinitions.genmScrapFl   'スクラップフラグ
+        Dim SCRAP_FL As FKDef.genmScrapFl   'スクラップフラグ
         Dim SCRAPJUR_GENKA_PLUS As Integer          'スクラップ重量原価按分指示
         Dim SCRAP_JUR As Decimal                    'スクラップ重量
         Dim SCRAP_GENTANKA As Decimal               '' SCRAP_GENTANKA
@@ -276,7 +276,7 @@ Partial Module CostRecalcModule
             DEN_YMD = ""                    '伝票日付
             KANRYO_YMD = ""                 '完了日付
             DEN_NO = 0                      '伝票№
-            SCRAP_FL = AppDefinitions.genmScrapFl.None   'スクラップフラグ
+            SCRAP_FL = FKDef.genmScrapFl.None   'スクラップフラグ
             SCRAPJUR_GENKA_PLUS = 0         'スクラップ重量原価按分指示
             SCRAP_JUR = 0                   'スクラップ重量
             SCRAP_GENTANKA = 0              '新単価
@@ -311,8 +311,8 @@ Public Module MDL_Main
     Public g_strKikanFrom As String = ""
     Public g_strKikanTo As String = ""
     Public PeriodYearMonth As String = ""
-    Public m_frmSyori As ProgressDialog = Nothing
-    Public m_CalcGenkaTaisyo As AppDefinitions.genmKanseihinFl
+    Public m_frmSyori As FRM_COM09_001 = Nothing
+    Public m_CalcGenkaTaisyo As FKDef.genmKanseihinFl
     Public m_CalcGenkaSoukoAVG_Only As Boolean = False
     ''' <summary>
     ''' This is created at module load and is never Nothing. The m_Upd lists below stay Nothing

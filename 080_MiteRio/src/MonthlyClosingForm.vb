@@ -42,8 +42,8 @@ Public Class MonthlyClosingForm
             ds = New DataSet
 
             ' Values are concatenated into the SQL text, so single quotes are doubled.
-            Com01ERR = AppGlobals.gcnnMain.ExecuteAdapter("SELECT UNYO_VAL FROM C15_UNYO " &
-                                                     "WHERE  PG_ID='" & AppGlobals.gstrPgID.Replace("'", "''") & "' AND UNYO_KEY ='CALC_GENKA_KAISUU' AND KAISYA_CD ='" & AppGlobals.gstrKaiCd.Replace("'", "''") & "'",
+            Com01ERR = FK01.gcnnMain.ExecuteAdapter("SELECT UNYO_VAL FROM C15_UNYO " &
+                                                     "WHERE  PG_ID='" & FK01.gstrPgID.Replace("'", "''") & "' AND UNYO_KEY ='CALC_GENKA_KAISUU' AND KAISYA_CD ='" & FK01.gstrKaiCd.Replace("'", "''") & "'",
                                                      ds, "")
 
             Select Case Com01ERR
@@ -54,7 +54,7 @@ Public Class MonthlyClosingForm
                 Case Com01Def.Com01Err.Inv
                     ' For Inv the setting row is inserted with a count of 1, and that count is
                     ' used now.
-                    Com01ERR = AppGlobals.gcnnMain.RunSql("INSERT INTO C15_UNYO (KAISYA_CD,PG_ID,UNYO_KEY,UNYO_VAL) VALUES ('" & AppGlobals.gstrKaiCd.Replace("'", "''") & "','" & AppGlobals.gstrPgID.Replace("'", "''") & "','CALC_GENKA_KAISUU','1')", 0)
+                    Com01ERR = FK01.gcnnMain.RunSql("INSERT INTO C15_UNYO (KAISYA_CD,PG_ID,UNYO_KEY,UNYO_VAL) VALUES ('" & FK01.gstrKaiCd.Replace("'", "''") & "','" & FK01.gstrPgID.Replace("'", "''") & "','CALC_GENKA_KAISUU','1')", 0)
                     If Com01ERR < 0 Then
                         ERR_MSG = "運用設定の更新に失敗しました"
                         ' Exit Sub and Return inside Try still run Finally, which shows ERR_MSG
@@ -77,8 +77,8 @@ Public Class MonthlyClosingForm
             m_inpmanNm = ""
             ' When the person is not found the name stays empty, and the history entry then
             ' carries only the code.
-            If TantoLookup.FK02_Search_Tanto(AppGlobals.gstrInpMan, False, TantoLookup.TantoUsageKind.SiyoAll, "", "") = 0 Then
-                m_inpmanNm = TantoLookup.gusrFK02_Tanto.TAN_NM
+            If FK02.FK02_Search_Tanto(FK01.gstrInpMan, False, FK02.FK02Siyokbn.SiyoAll, "", "") = 0 Then
+                m_inpmanNm = FK02.gusrFK02_Tanto.TAN_NM
             End If
             '原価再計算の最終年月を表示する
             lblEndRecalcGenkaYM.Text = ""
@@ -105,8 +105,8 @@ Public Class MonthlyClosingForm
             Else
                 ' Otherwise FK01_CalcMonSimYmd is given the server date, not the local clock. Its
                 ' result is moved back one month to give the default year-month.
-                Call AppGlobals.FK01_CalcMonSimYmd(Format(CDate(gcnnMain.GetSvrTime(False)), "yyyyMMdd"), wkKikanFrom)
-                wkKikanFrom = DateConverter.Com06_99toDD(wkKikanFrom)
+                Call FK01.FK01_CalcMonSimYmd(Format(CDate(gcnnMain.GetSvrTime(False)), "yyyyMMdd"), wkKikanFrom)
+                wkKikanFrom = Com06.Com06_99toDD(wkKikanFrom)
                 ' The value must be eight characters, yyyyMMdd, for these substrings.
                 wkKikanFrom = wkKikanFrom.Substring(0, 4) & "/" & wkKikanFrom.Substring(4, 2) & "/" & wkKikanFrom.Substring(6, 2)
                 wkKikanFrom = Format(DateAdd("m", -1, CDate(wkKikanFrom)), "yyyyMM")
@@ -129,12 +129,12 @@ Public Class MonthlyClosingForm
                 Exit Sub
             End If
             If v_InpMinYmd <> "" Then
-                lblInpMinYmd.Text = DateConverter.Com06_DayFmt2(v_InpMinYmd)
+                lblInpMinYmd.Text = Com06.Com06_DayFmt2(v_InpMinYmd)
             Else
                 lblInpMinYmd.Text = ""
             End If
             If v_InpMaxYmd <> "" Then
-                lblInpMaxYmd.Text = DateConverter.Com06_DayFmt2(v_InpMaxYmd)
+                lblInpMaxYmd.Text = Com06.Com06_DayFmt2(v_InpMaxYmd)
             Else
                 lblInpMaxYmd.Text = ""
             End If
@@ -178,7 +178,7 @@ Public Class MonthlyClosingForm
             If gstrSetlYmd.Substring(6, 2) = "99" Then
                 '「月の終わり」が設定されている場合
                 bufKikanFrom = PI_sYm & "01"
-                bufKikanTo = DateConverter.Com06_99toDD(PI_sYm & "99")
+                bufKikanTo = Com06.Com06_99toDD(PI_sYm & "99")
             Else
                 '）「月の終わり」ではない場合　
                 Dim tmpStr As String = ""
@@ -186,17 +186,17 @@ Public Class MonthlyClosingForm
                 '=====================================================================
                 '呼出関数：月次処理FK連動日付計算取得
                 '=====================================================================
-                Call FK01_CalcMonSimYmd(Format(CDate(DateConverter.Com06_DayFmt(DateConverter.Com06_99toDD(PI_sYm & "99"))), "yyyyMMdd"), tmpStr)
-                tmpStr = Format(CDate(DateConverter.Com06_DayFmt(DateConverter.Com06_99toDD(PI_sYm & "99"))), "")
+                Call FK01_CalcMonSimYmd(Format(CDate(Com06.Com06_DayFmt(Com06.Com06_99toDD(PI_sYm & "99"))), "yyyyMMdd"), tmpStr)
+                tmpStr = Format(CDate(Com06.Com06_DayFmt(Com06.Com06_99toDD(PI_sYm & "99"))), "")
                 ' Substring(0, 8) expects the formatted date to start with year, separator, month,
                 ' separator, as in yyyy/MM/. The two-digit closing day from gstrSetlYmd is
                 ' appended to it.
                 tmpStr = tmpStr.Substring(0, 8) & gstrSetlYmd.Substring(6, 2)  '99を除く
-                tmpStr = DateConverter.Com06_99toDD(tmpStr)
+                tmpStr = Com06.Com06_99toDD(tmpStr)
 
                 '月末日を取得し　抽出年月の翌月初日を取得する
                 bufKikanFrom = Format(DateAdd("m", -1, CDate(tmpStr)), "yyyyMMdd")
-                bufKikanFrom = Format(DateAdd("d", 1, CDate(DateConverter.Com06_DayFmt(bufKikanFrom))), "yyyyMMdd")
+                bufKikanFrom = Format(DateAdd("d", 1, CDate(Com06.Com06_DayFmt(bufKikanFrom))), "yyyyMMdd")
 
                 '抽出年月の月末日を取得する
                 bufKikanTo = Format(DateAdd("m", 0, CDate(tmpStr)), "yyyyMMdd")
@@ -230,11 +230,11 @@ Public Class MonthlyClosingForm
                 End If
                 ' g_strKikanFrom and g_strKikanTo have already been overwritten by GetKikan here,
                 ' even when the label is cleared. ErrCheck and SubMainProc read these values.
-                If DateConverter.Com06_CheckYmd(g_strKikanFrom) < 0 Then
+                If Com06.Com06_CheckYmd(g_strKikanFrom) < 0 Then
                     lblKikan.Text = ""
                     Exit Sub
                 End If
-                If DateConverter.Com06_CheckYmd(g_strKikanTo) < 0 Then
+                If Com06.Com06_CheckYmd(g_strKikanTo) < 0 Then
                     lblKikan.Text = ""
                     Exit Sub
                 End If
@@ -263,7 +263,7 @@ Public Class MonthlyClosingForm
         Dim bRtn As Boolean = False
 
         Try
-            If FK01_UpdateActivePG(AppGlobals.gstrPgID, Handle, ERR_MSG) < 0 Then
+            If FK01_UpdateActivePG(FK01.gstrPgID, Handle, ERR_MSG) < 0 Then
                 Exit Sub
             End If
 
@@ -277,7 +277,7 @@ Public Class MonthlyClosingForm
             '================================
             '前回終了時のウィンドウ位置を復元する
             '================================
-            If IniFileAccess.Com05_IniGet(gstrMyPgIniFullPath, Me.Name,
+            If Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name,
                                 "WindowState", sTmp) = 0 Then
                 ' The INI section is Me.Name, which the designer sets to FRM_F10_001. Renaming the
                 ' form loses the saved position.
@@ -290,25 +290,25 @@ Public Class MonthlyClosingForm
                         Case FormWindowState.Maximized
                             Me.WindowState = FormWindowState.Maximized
                         Case Else
-                            If IniFileAccess.Com05_IniGet(gstrMyPgIniFullPath, Me.Name,
+                            If Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name,
                                                     "GamenLeft", sTmp) = 0 Then
                                 If IsNumeric(sTmp) Then
                                     Me.Left = CInt(sTmp)
                                 End If
                             End If
-                            If IniFileAccess.Com05_IniGet(gstrMyPgIniFullPath, Me.Name,
+                            If Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name,
                                                     "GamenTop", sTmp) = 0 Then
                                 If IsNumeric(sTmp) Then
                                     Me.Top = CInt(sTmp)
                                 End If
                             End If
-                            If IniFileAccess.Com05_IniGet(gstrMyPgIniFullPath, Me.Name,
+                            If Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name,
                                                     "GamenWidth", sTmp) = 0 Then
                                 If IsNumeric(sTmp) Then
                                     Me.Width = CInt(sTmp)
                                 End If
                             End If
-                            If IniFileAccess.Com05_IniGet(gstrMyPgIniFullPath, Me.Name,
+                            If Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name,
                                                     "GamenHeight", sTmp) = 0 Then
                                 If IsNumeric(sTmp) Then
                                     Me.Height = CInt(sTmp)
@@ -369,24 +369,24 @@ Public Class MonthlyClosingForm
         ' Bounds are saved in every window state, but Load applies them only when the saved state
         ' is normal. Exceptions are swallowed, so closing always proceeds.
         Try
-            Call AppGlobals.FK01_WriteOpeLog("終了", "")
+            Call FK01.FK01_WriteOpeLog("終了", "")
 
             '================================
             '終了時のウィンドウ位置を記憶する
             '================================
-            IniFileAccess.Com05_IniSet(gstrMyPgIniFullPath, Me.Name,
+            Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name,
                                 "WindowState",
                                 CInt(Me.WindowState).ToString)
-            IniFileAccess.Com05_IniSet(gstrMyPgIniFullPath, Me.Name,
+            Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name,
                                 "GamenLeft",
                                 Me.Left.ToString)
-            IniFileAccess.Com05_IniSet(gstrMyPgIniFullPath, Me.Name,
+            Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name,
                                 "GamenTop",
                                 Me.Top.ToString)
-            IniFileAccess.Com05_IniSet(gstrMyPgIniFullPath, Me.Name,
+            Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name,
                                 "GamenWidth",
                                 Me.Width.ToString)
-            IniFileAccess.Com05_IniSet(gstrMyPgIniFullPath, Me.Name,
+            Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name,
                                 "GamenHeight",
                                 Me.Height.ToString)
 
@@ -423,7 +423,7 @@ Public Class MonthlyClosingForm
         Dim ERR_MSG As String = ""
         Dim frm As ExecutionHistoryForm = Nothing
         Try
-            Call AppGlobals.FK01_WriteOpeLog("履歴", "実行履歴の表示")
+            Call FK01.FK01_WriteOpeLog("履歴", "実行履歴の表示")
             frm = New ExecutionHistoryForm
             frm.ShowDialog(Me)
             ' Set to Nothing so Finally does not dispose it a second time.
@@ -476,7 +476,7 @@ Public Class MonthlyClosingForm
             '================================
             'ショートカット設定.
             '================================
-            Call ControlHelper.SetShortcuts(Me, GcShortcut1, pStrArrNormal.ToArray, False)
+            Call CtlDef.SetShortcuts(Me, GcShortcut1, pStrArrNormal.ToArray, False)
 
             RtnCode = 0
         Catch ex As Exception
@@ -646,7 +646,7 @@ Public Class MonthlyClosingForm
 
             If chkKeijoCheck.Checked Then
                 listMikeijou.Clear()
-                Call AppGlobals.FK01_WriteOpeLog("実行", "売上・仕入伝票未計上チェック, 指定年月:" & txtYM.Text)
+                Call FK01.FK01_WriteOpeLog("実行", "売上・仕入伝票未計上チェック, 指定年月:" & txtYM.Text)
 
                 ' 0 shows the list of unposted slips and 15 means none were found. Any other
                 ' return does not stop the steps below.
@@ -665,12 +665,12 @@ Public Class MonthlyClosingForm
             Dim G_strKikanTo_Zenzit As String
 
             If chkRecalcGenka.Checked Then
-                m_frmSyori = New ProgressDialog(Me, False, "")
+                m_frmSyori = New FRM_COM09_001(Me, False, {""})
                 m_frmSyori.SetBarValue(1, 0, 0)
                 m_frmSyori.CountUp(0)
                 ' Period end moved back one month. Only its yyyyMM part is passed to
                 ' MonthlyAverageTnk below.
-                G_strKikanTo_Zenzit = Format(DateAdd("m", -1, CDate(DateConverter.Com06_DayFmt(g_strKikanTo))), "yyyyMMdd")
+                G_strKikanTo_Zenzit = Format(DateAdd("m", -1, CDate(Com06.Com06_DayFmt(g_strKikanTo))), "yyyyMMdd")
 
                 ' The lists are created anew on every run, so entries from a previous run do not
                 ' carry over.
@@ -681,7 +681,7 @@ Public Class MonthlyClosingForm
                 m_UpdMacZaiDataNo = New List(Of Integer)
                 m_UpdMacBdDataNo = New List(Of Integer)
 
-                Call AppGlobals.FK01_WriteOpeLog("実行", "原価再計算, 指定年月:" & txtYM.Text)
+                Call FK01.FK01_WriteOpeLog("実行", "原価再計算, 指定年月:" & txtYM.Text)
 
                 Dim nPrgCnt2 As Integer = 1
 
@@ -796,12 +796,12 @@ Public Class MonthlyClosingForm
                 v_NewInpMaxMm = ""
                 ' The new earliest input date is the day after the period end. That is the 21st
                 ' for a closing day of 20, or the 1st of the next month for month-end closing.
-                v_NewInpMinMm = Format(DateAdd("d", 1, CDate(DateConverter.Com06_DayFmt(g_strKikanTo))), "yyyyMMdd")
+                v_NewInpMinMm = Format(DateAdd("d", 1, CDate(Com06.Com06_DayFmt(g_strKikanTo))), "yyyyMMdd")
 
                 If (UpdateUnyoINP_MIN_YMD(v_NewInpMinMm, ERR_MSG)) <> 0 Then
                     Exit Sub
                 End If
-                Call AppGlobals.FK01_WriteOpeLog("実行", "入力可能年月日:" & txtYM.Text)
+                Call FK01.FK01_WriteOpeLog("実行", "入力可能年月日:" & txtYM.Text)
                 ' GenUnyoInpYnd writes both arguments, replacing the date computed above with the
                 ' stored values. A label keeps its old text when a value comes back empty.
                 If GenUnyoInpYnd(v_NewInpMinMm, v_NewInpMaxMm, ERR_MSG) <> 0 Then
@@ -809,10 +809,10 @@ Public Class MonthlyClosingForm
                 End If
 
                 If v_NewInpMinMm <> "" Then
-                    lblInpMinYmd.Text = DateConverter.Com06_DayFmt2(v_NewInpMinMm)
+                    lblInpMinYmd.Text = Com06.Com06_DayFmt2(v_NewInpMinMm)
                 End If
                 If v_NewInpMaxMm <> "" Then
-                    lblInpMaxYmd.Text = DateConverter.Com06_DayFmt2(v_NewInpMaxMm)
+                    lblInpMaxYmd.Text = Com06.Com06_DayFmt2(v_NewInpMaxMm)
                 End If
 
                 OptimizeMsg = OptimizeMsg & "・入力可能年月日自を更新しました" + vbNewLine + vbNewLine
@@ -938,7 +938,7 @@ Public Class MonthlyClosingForm
             If tTB_TopMenu.Tag IsNot Nothing Then
                 '何か処理をしてスレッドスリープ（AUTO_TASK）
                 Me.Cursor = Cursors.WaitCursor
-                Call AppGlobals.FK01_OpenPg(CStr(tTB_TopMenu.Tag))
+                Call FK01.FK01_OpenPg(CStr(tTB_TopMenu.Tag))
                 ' The sleep runs on the UI thread, so the form does not respond for that second.
                 Threading.Thread.Sleep(1000)
                 Me.Cursor = Cursors.Default

@@ -35,12 +35,12 @@ Module MonthlyInventoryModule
         Dim intRtn As Integer = -255
         Dim CL01 As New System.Text.StringBuilder
         Dim strKikanFrom As String = ""
-        Dim frmWait As ProgressDialog = Nothing
+        Dim frmWait As FRM_COM09_001 = Nothing
 
         Dim bolTrans As Boolean = False
 
         Try
-            frmWait = New ProgressDialog(PI_OwnerForm _
+            frmWait = New FRM_COM09_001(PI_OwnerForm _
                                         , True _
                                         , New String() {PI_NoticeMsg})
 

@@ -70,7 +70,7 @@ Partial Public Class FRM_LZ01_001
 				Me.chkPreview.Checked = True
 			End If
 
-			MDL_LZ01_Main.m_ExcelTemplateNm = "SeldaFen_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
+			MDL_LZ01_Main.m_ExcelTemplateNm = "FkHb_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
 
 			' Docking is laid out from the back of the z-order forward. Sending pnlTitle back last
 			' makes it claim its edge first, then pnlFoot, and pnl1 with Dock Fill takes the

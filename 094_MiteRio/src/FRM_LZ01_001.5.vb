@@ -104,7 +104,7 @@ Partial Public Class FRM_LZ01_001
 
             ' The progress form is already closed, so it does not stay over Excel while the macro
             ' runs.
-            lngRow = COM08_RunMacro(FK01.gstrXlsDirNm, "\SeldaFen_ListFmtMeisai.xlsm", "gSubMeisai_Exoprt", FK12.gstrFK12_ExportFileNm, PL_ErrMsg, PL_Param)
+            lngRow = COM08_RunMacro(FK01.gstrXlsDirNm, "\FkHb_ListFmtMeisai.xlsm", "gSubMeisai_Exoprt", FK12.gstrFK12_ExportFileNm, PL_ErrMsg, PL_Param)
 
 ExitProc:
 

@@ -50,7 +50,7 @@ Partial Public Class FRM_LZ01_001
     ''' launch permission and EXE path fields below.
     ''' </summary>
     Private Const C_NSKINP_PGID As String = "D41"
-    Private Const C_NSKINP_EXENAME As String = "SeldaFen_D41.exe"
+    Private Const C_NSKINP_EXENAME As String = "FkHb_D41.exe"
     'エクスポート用定義
     Private Const C_EXP_FMT_FILE_NM As String = "\wk_入出庫明細表ExpFmt.txt"             'フォーマットファイル名
     ''' <summary>

@@ -63,6 +63,7 @@ Partial Public Module FK01
 
             '削除決算データ
             gunyDLT_SETL_YMD = ""
+            gunyRECALCGENKA_END_YM = ""
 
             'その他原価に関する情報
             gunyTOKHIN_TANKA_KBN = FKDef.genmTokhinTankaKbn.TokNouHin
@@ -310,6 +311,8 @@ Partial Public Module FK01
                                 gunyDLT_LOG_YMD = strUnyoVal
                             Case "DLT_SETL_YMD"
                                 gunyDLT_SETL_YMD = strUnyoVal
+                            Case "RECALCGENKA_END_YM"
+                                gunyRECALCGENKA_END_YM = strUnyoVal
                             Case "TOKHIN_TANKA_KBN"
                                 gunyTOKHIN_TANKA_KBN = strUnyoVal
                             Case "SIRHIN_TANKA_KBN"

@@ -368,6 +368,8 @@ Partial Public Module FK01
     ''' <summary>DIC_決算データ（更新系）消去決算年月 </summary>
     ''' <remarks>DIC_決算データ（更新系）の消去時期を示す。前回消去による年月を記録（新規起動時に設定</remarks>
     Public gunyDLT_SETL_YMD As String
+    ''' <summary>原価再計算の終了年月(月次処理 F10 が記録する)</summary>
+    Public gunyRECALCGENKA_END_YM As String
 
     ''' <summary>得意先品名親単価設定区分 </summary>
     ''' <remarks>得意先品名親単価設定区分 得意先品名親単価設定時、従前得意先品名設定時のEnterキーの動作

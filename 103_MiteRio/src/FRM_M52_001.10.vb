@@ -21,7 +21,7 @@ Partial Public Class FRM_M52_001
     '処理概要 : 一覧初期表示（データ取得後グリッドへの書き込み処理）
     '--------------------------------------------------------------------
     Private Sub bgWorkerHyoji_RunWorkerCompleted(sender As Object, _
-                            e As System.ComponentModel.RunWorkerCompletedEventArgs)
+                            e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgWorkerHyoji.RunWorkerCompleted
 
         Dim strMsg As String = ""
 

@@ -25,7 +25,7 @@ Partial Public Class FRM_M52_001
     '-------------------------------------------------------------------------------
     '　商品コード
     '-------------------------------------------------------------------------------
-    Private Sub txtCd_Validated(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtCd_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtCd.Validated
 
         Dim strMsg As String = ""
 
@@ -438,7 +438,7 @@ Partial Public Class FRM_M52_001
             Me.Cursor = Cursors.Default
         End Try
     End Sub
-    Private Sub txtKobetuNm1_Validated(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtKobetuNm1_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtNm1.Validated
 
         ' The short name defaults to the first name only while it is blank. A value the user
         ' already entered is kept.
@@ -449,14 +449,14 @@ Partial Public Class FRM_M52_001
         End If
 
     End Sub
-    Private Sub txtCd_SansyoSelected(ByRef sender As Object, ByVal Cd As String)
+    Private Sub txtCd_SansyoSelected(ByRef sender As Object, ByVal Cd As String) Handles txtCd.SansyoSelected
 
         ' Moving focus forward after a lookup selection makes the code field validate, which runs
         ' txtCd_Validated.
         SelectNextControl(CType(sender, Control), True, True, True, True)
 
     End Sub
-    Private Sub radSearchCd_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub radSearchCd_CheckedChanged(sender As Object, e As EventArgs) Handles radSearchCd.CheckedChanged
 
         If radSearchCd.Checked = True Then
 
@@ -469,7 +469,7 @@ Partial Public Class FRM_M52_001
         End If
 
     End Sub
-    Private Sub radSearchNm_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub radSearchNm_CheckedChanged(sender As Object, e As EventArgs) Handles radSearchNm.CheckedChanged
 
         If radSearchNm.Checked = True Then
 
@@ -480,7 +480,7 @@ Partial Public Class FRM_M52_001
         End If
 
     End Sub
-    Private Sub radSearchKm_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub radSearchKm_CheckedChanged(sender As Object, e As EventArgs) Handles radSearchKm.CheckedChanged
 
         If radSearchKm.Checked = True Then
 
@@ -498,7 +498,7 @@ Partial Public Class FRM_M52_001
                         cboHinSyuCdPrd.ModifiedChanged, txtBikou2.ModifiedChanged, _
                         txtBikou3.ModifiedChanged, txtSunpou_1_Tani.ModifiedChanged, _
                         txtSunpou_2_Tani.ModifiedChanged, txtSunpou_3_Tani.ModifiedChanged, _
-                        txtSunpou_4_Tani.ModifiedChanged
+                        txtSunpou_4_Tani.ModifiedChanged, chkKanseihinFl.CheckedChanged
 
 
         ' Only edit mode tracks changes. In add mode nothing is switched.
@@ -532,7 +532,7 @@ Partial Public Class FRM_M52_001
 
     '2011.07.01 要望により以下追加
     '　変更伝票作成有り　と　ロット管理あり　をくっつけるため
-    Private Sub radSiyoOn_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub radSiyoOn_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles radSiyoOn.CheckedChanged, radLotFl_Lot.CheckedChanged, radLotFl_Normal.CheckedChanged
 
         ' This handler also serves the lot radios, so a change of either one marks the record as
         ' edited.
@@ -550,7 +550,7 @@ Partial Public Class FRM_M52_001
             With cboGenkaHou
                 Dim i As Integer
                 For i = 0 To .Items.Count - 1
-                    If CType(.Items(i).Tag, Integer) = genmGenkaHou.None Then
+                    If CType(.Items(i).Tag, Integer) = genmGenkaHou.Lot Then
                         .SelectedIndex = i
                         .Items(i).Visible = True
                     Else
@@ -562,7 +562,7 @@ Partial Public Class FRM_M52_001
             With cboTanaHou
                 Dim i As Integer
                 For i = 0 To .Items.Count - 1
-                    If CType(.Items(i).Tag, Integer) = genmTanaHou.None Then
+                    If CType(.Items(i).Tag, Integer) = genmTanaHou.Lot Then
                         .SelectedIndex = i
                         .Items(i).Visible = True
                     Else
@@ -580,7 +580,7 @@ Partial Public Class FRM_M52_001
             With cboGenkaHou
                 Dim i As Integer
                 For i = 0 To .Items.Count - 1
-                    If CType(.Items(i).Tag, Integer) = genmGenkaHou.None Then
+                    If CType(.Items(i).Tag, Integer) = genmGenkaHou.Lot Then
                         .Items(i).Visible = False
                     Else
                         ' For normal management the None entry is hidden and the system-wide
@@ -598,7 +598,7 @@ Partial Public Class FRM_M52_001
             With cboTanaHou
                 Dim i As Integer
                 For i = 0 To .Items.Count - 1
-                    If CType(.Items(i).Tag, Integer) = genmTanaHou.None Then
+                    If CType(.Items(i).Tag, Integer) = genmTanaHou.Lot Then
                         .Items(i).Visible = False
                     Else
                         If CType(.Items(i).Tag, Integer) = gunyTANA_HOU Then
@@ -620,7 +620,7 @@ Partial Public Class FRM_M52_001
 
 #Region "イベント定義（System.ComponentModel.BackgroundWorker）"
     Private Sub bgWorkerKousin_DoWork(ByVal sender As Object, _
-                                      ByVal e As System.ComponentModel.DoWorkEventArgs)
+                                      ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bgWorkerKousin.DoWork
         Try
 
             '戻り値を初期化(UPDATEビルド機能（1）)
@@ -638,12 +638,12 @@ Partial Public Class FRM_M52_001
 
     End Sub
     Private Sub bgWorkerKousin_ProgressChanged(ByVal sender As Object, _
-                                               ByVal e As System.ComponentModel.ProgressChangedEventArgs)
+                                               ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles bgWorkerKousin.ProgressChanged
 
     End Sub
     '追加(UPDATEビルド機能（1）)
     Private Sub bgWorker_RunWorkerCompleted(ByVal sender As Object, _
-                                            ByVal e As RunWorkerCompletedEventArgs)
+                                            ByVal e As RunWorkerCompletedEventArgs) Handles bgWorkerKousin.RunWorkerCompleted
         Dim strMsg As String = ""
 
         Try

@@ -116,7 +116,7 @@ Partial Public Class FRM_M52_001
 
 
             'Lot付きありかどうかでタイトルロット絞り込みの表示/非表示を決める
-            If gunyLOT_YOUHI = LOT_YOUHI.NotHave Then
+            If gunyLOT_YOUHI = genmLotYouhi.NotNeed Then
                 lblTitolLotFl.Visible = False
                 pnlLotFl.Visible = False
                 Me.spdMaster.ActiveSheet.ColumnHeader.Columns(31).Visible = False
@@ -233,7 +233,7 @@ Partial Public Class FRM_M52_001
             End If
 
             'Lot付きありかどうかで隠し項目表示を決める
-            If gunyLOT_YOUHI = LOT_YOUHI.NotHave Then
+            If gunyLOT_YOUHI = genmLotYouhi.NotNeed Then
                 Me.lblTitolLotFl.Visible = False
                 Me.pnlLotFl.Visible = False
             Else

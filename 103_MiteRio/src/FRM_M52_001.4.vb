@@ -445,16 +445,16 @@ Partial Public Class FRM_M52_001
         End Try
     End Function
 
-    Private Sub btnHyoji_Click(sender As Object, e As EventArgs)
+    Private Sub btnHyoji_Click(sender As Object, e As EventArgs) Handles btnHyoji.Click
         FncShowItiran()
     End Sub
 
-    Private Sub txtItiranCd_DoubleClick(sender As Object, e As EventArgs)
+    Private Sub txtItiranCd_DoubleClick(sender As Object, e As EventArgs) Handles txtItiranCd.DoubleClick
         ' A double-click here does the same as pressing F8.
         Me.SubF8Syori()
     End Sub
 
-    Private Sub spdMaster_CellDoubleClick(sender As Object, e As FarPoint.Win.Spread.CellClickEventArgs)
+    Private Sub spdMaster_CellDoubleClick(sender As Object, e As FarPoint.Win.Spread.CellClickEventArgs) Handles spdMaster.CellDoubleClick
         ' Only a double-click on column 4 acts; other columns ignore it.
         If e.Column = 4 Then
             Me.SubF8Syori()

@@ -18,7 +18,7 @@ Partial Public Class FRM_M52_001
     '  一覧関連イベント
     '-----------------------------------------------------------------------------------
     '** スプレッドのボタンがクリックされた場合 **
-    Private Sub spdMaster_ButtonClicked(ByVal sender As System.Object, ByVal e As FarPoint.Win.Spread.EditorNotifyEventArgs)
+    Private Sub spdMaster_ButtonClicked(ByVal sender As System.Object, ByVal e As FarPoint.Win.Spread.EditorNotifyEventArgs) Handles spdMaster.ButtonClicked
         Dim strOrderBy As String = ""
 
         Select Case e.Column
@@ -104,17 +104,17 @@ Partial Public Class FRM_M52_001
     End Sub
 
     '** スプレッドの列幅が変更された場合 **
-    Private Sub spdMaster_ColumnWidthChanged(sender As Object, e As FarPoint.Win.Spread.ColumnWidthChangedEventArgs)
+    Private Sub spdMaster_ColumnWidthChanged(sender As Object, e As FarPoint.Win.Spread.ColumnWidthChangedEventArgs) Handles spdMaster.ColumnWidthChanged
         ResizeEditor()
     End Sub
 
     '** スプレッドの行幅が変更された場合 **
-    Private Sub spdMaster_RowHeightChanged(sender As Object, e As FarPoint.Win.Spread.RowHeightChangedEventArgs)
+    Private Sub spdMaster_RowHeightChanged(sender As Object, e As FarPoint.Win.Spread.RowHeightChangedEventArgs) Handles spdMaster.RowHeightChanged
         ResizeEditor()
     End Sub
 
     '** スプレッドがフォーカスを受信した場合 **
-    Private Sub spdMaster_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub spdMaster_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles spdMaster.Enter
 
         ' Only when focus arrives without a mouse press, such as from the keyboard, is it passed
         ' on to the current editor. After a click, the clicked cell decides.
@@ -134,7 +134,7 @@ Partial Public Class FRM_M52_001
     End Sub
 
     '** スプレッドのセルがフォーカスされた(現在のセルが変更された)場合 **
-    Private Sub spdMaster_EnterCell(sender As Object, e As FarPoint.Win.Spread.EnterCellEventArgs)
+    Private Sub spdMaster_EnterCell(sender As Object, e As FarPoint.Win.Spread.EnterCellEventArgs) Handles spdMaster.EnterCell
 
         m_SpdMouseDownFlg = False
         Call ShowEditor(e.Row, e.Column)
@@ -148,20 +148,20 @@ Partial Public Class FRM_M52_001
 
     '●Key Down Event
     Private Sub spdMaster_KeyDown(sender As Object, _
-                       e As System.Windows.Forms.KeyEventArgs)
+                       e As System.Windows.Forms.KeyEventArgs) Handles spdMaster.KeyDown
         '一覧・キーダウンイベント
         FncItiranKeyDown(sender, e)
     End Sub
 
     '** スプレッドのセルがフォーカスを外れた(現在のセルが変更されようとしている)場合 **
-    Private Sub spdMaster_LeaveCell(sender As Object, e As FarPoint.Win.Spread.LeaveCellEventArgs)
+    Private Sub spdMaster_LeaveCell(sender As Object, e As FarPoint.Win.Spread.LeaveCellEventArgs) Handles spdMaster.LeaveCell
         m_SpdMouseDownFlg = False
         ' Leaving a cell always writes the editor value back and hides the editor.
         Call HideEditor(True)
     End Sub
 
     '** スプレッドの表示位置が変更された場合 **
-    Private Sub spdMaster_LeftChange(sender As Object, e As FarPoint.Win.Spread.LeftChangeEventArgs)
+    Private Sub spdMaster_LeftChange(sender As Object, e As FarPoint.Win.Spread.LeftChangeEventArgs) Handles spdMaster.LeftChange
         If m_curEditor IsNot Nothing Then
             ' Frozen columns do not move when scrolling sideways, so the editor only needs moving
             ' when the current column is past them.
@@ -171,14 +171,14 @@ Partial Public Class FRM_M52_001
         End If
     End Sub
     '** スプレッドでマウスが押された場合 **
-    Private Sub spdMaster_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs)
+    Private Sub spdMaster_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles spdMaster.MouseDown
 
         ' Marks that the next focus change comes from a mouse press.
         m_SpdMouseDownFlg = True
 
     End Sub
     '** スプレッドの表示位置が変更された場合 **
-    Private Sub spdMaster_TopChange(sender As Object, e As FarPoint.Win.Spread.TopChangeEventArgs)
+    Private Sub spdMaster_TopChange(sender As Object, e As FarPoint.Win.Spread.TopChangeEventArgs) Handles spdMaster.TopChange
         If m_curEditor IsNot Nothing Then
             ' Frozen rows do not move when scrolling vertically, so the editor only needs moving
             ' when the current row is below them.

@@ -245,7 +245,7 @@ Partial Public Class FRM_M52_001
             shSpd.Cells(sRow, 48).Text = cd
             shSpd.Cells(sRow, 49).Text = MstDef.GetValListNm(MDL_M52_Main.m_listKazeiSir, cd)
 
-            cd = CStr(genmSurKanriKbn.CRT)
+            cd = CStr(genmSurKanriKbn.KanriSur)
             shSpd.Cells(sRow, 67).Text = cd
             shSpd.Cells(sRow, 68).Text = MstDef.GetValListNm(MDL_M52_Main.m_listSurKanriKbn, cd)
 
@@ -254,11 +254,11 @@ Partial Public Class FRM_M52_001
             shSpd.Cells(sRow, 71).Text = CStr(Me.cboItiranGTankaKbnNm.SelectedItem.Tag)
             shSpd.Cells(sRow, 72).Text = Me.cboItiranGTankaKbnNm.SelectedItem.Text
 
-            cd = CStr(genmKngHsuFl.Fix)
+            cd = CStr(genmKngHsuFl.Down)
             shSpd.Cells(sRow, 73).Text = cd
             shSpd.Cells(sRow, 74).Text = MstDef.GetValListNm(MDL_M52_Main.m_listKngHsuFl, cd)
 
-            cd = CStr(genmJurHsuFl.Fix)
+            cd = CStr(genmJurHsuFl.MarumeJis)
             shSpd.Cells(sRow, 28).Text = cd
             shSpd.Cells(sRow, 29).Text = MstDef.GetValListNm(MDL_M52_Main.m_listJurHsuFl, cd)
 
@@ -282,7 +282,7 @@ Partial Public Class FRM_M52_001
             shSpd.Cells(sRow, 30).Text = cd
             shSpd.Cells(sRow, 31).Text = MstDef.GetValListNm(MDL_M52_Main.m_listLotFl, cd)
 
-            cd = CStr(genmYoteiSurYouhi.Control)
+            cd = CStr(genmYoteiSurYouhi.Need)
             shSpd.Cells(sRow, 85).Text = cd
             shSpd.Cells(sRow, 86).Text = MstDef.GetValListNm(MDL_M52_Main.m_listYoteiSurYouhi, cd)
 

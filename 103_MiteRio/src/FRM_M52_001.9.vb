@@ -194,7 +194,7 @@ Partial Public Class FRM_M52_001
         End Try
     End Sub
 
-    Private Sub txtJigyouCd_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub txtJigyouCd_KeyDown(sender As Object, e As KeyEventArgs) Handles txtItiranMstCd.KeyDown, txtItiranNum.KeyDown, txtItiranCd.KeyDown, txtItiranStr.KeyDown, txtItiranDate.KeyDown, txtItiranBugyoKmk.KeyDown, txtItiranBugyoHjo.KeyDown, txtItiranDaijinKmk.KeyDown, txtItiranDaijinHjo.KeyDown, txtItiranYayoiHjo.KeyDown, cboItiranCombo.KeyDown, cboItiranSurTaniNm.KeyDown, cboItiranTankaKbnNm.KeyDown, cboItiranGTankaKbnNm.KeyDown
         FncItiranKeyDown(sender, e)
     End Sub
 
@@ -373,7 +373,7 @@ Partial Public Class FRM_M52_001
     ''' A lookup selection copies the name into the cell(s) right after the code column. Column 23
     ''' fills two cells, 24 and 25. Columns not listed get nothing written.
     ''' </summary>
-    Private Sub txtItiranMstCd_SansyoSelected(ByRef sender As Object, Cd As String)
+    Private Sub txtItiranMstCd_SansyoSelected(ByRef sender As Object, Cd As String) Handles txtItiranMstCd.SansyoSelected
         Dim sj As FarPoint.Win.Spread.SheetView = Me.spdMaster.ActiveSheet
 
         Select Case m_curCol
@@ -464,7 +464,7 @@ Partial Public Class FRM_M52_001
     End Function
 
 
-    Private Sub bgWorkerHyoji_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub bgWorkerHyoji_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bgWorkerHyoji.DoWork
         Dim strErr As String = ""
         Try
             ' Stays -255 unless GetHin returns zero or more. A negative return exits early, and
@@ -546,7 +546,7 @@ Partial Public Class FRM_M52_001
         End Try
     End Sub
 
-    Private Sub bgWorkerHyoji_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs)
+    Private Sub bgWorkerHyoji_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles bgWorkerHyoji.ProgressChanged
 
     End Sub
 #End Region

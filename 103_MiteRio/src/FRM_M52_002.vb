@@ -30,7 +30,12 @@ Public Class FRM_M52_002
             m_ExcelTemplateNm = "FkHb_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
 
             'Excelアプリケーション起動の為に必要（使用可否の検査）
-            m_ExcelType = Type.GetTypeFromProgID("Excel.Application")
+            Try
+                m_ExcelType = Type.GetTypeFromProgID("Excel.Application")
+            Catch ex As NotImplementedException
+                ' No COM activation on this runtime (Mono): the same as Excel not installed.
+                m_ExcelType = Nothing
+            End Try
             ' The ProgID lookup yields Nothing when Excel is not registered on this machine. The
             ' design tab, with its button that opens the template, is then removed and Excel
             ' output is disabled. RemoveAt(1) relies on the design tab being the second page, as
@@ -493,7 +498,7 @@ Public Class FRM_M52_002
     End Sub
 
     'Excel帳票　出力クラスエラー通知
-    Private Sub XlsxReport1_Error(sender As Object, e As AdvanceSoftware.VBReport.ReportErrorEventArgs)
+    Private Sub XlsxReport1_Error(sender As Object, e As AdvanceSoftware.VBReport.ReportErrorEventArgs) Handles XlsxReport1.Error
         ' Error 37 is treated as a cancel and ignored. Any other number becomes an exception
         ' carrying the number and the library's message.
         If XlsxReport1.ErrorNo = 37 Then

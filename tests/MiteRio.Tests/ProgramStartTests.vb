@@ -8,6 +8,11 @@ Public Class ProgramStartTests
 
     <Theory>
     <InlineData("M66")>
+    <InlineData("LS03")>
+    <InlineData("M52")>
+    <InlineData("F10")>
+    <InlineData("LZ01")>
+    <InlineData("M58")>
     <InlineData("M59")>
     <InlineData("LU51")>
     <InlineData("DL18")>

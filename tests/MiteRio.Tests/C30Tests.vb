@@ -1,0 +1,64 @@
+Imports Xunit
+
+''' <summary>
+''' C30 データ削除処理: 削除基準日以前の伝票を削除する(VoucherDeleter.DelDenpyo、FRM_C30_001.SubF5Syori と同じ呼び方)
+''' </summary>
+Public Class C30Tests
+    Implements IDisposable
+
+    Public Sub New()
+        ProgramRunner.InitFK01()
+        Cleanup()
+        '見積: 基準日以前の1件(明細2行、履歴1件)と、基準日より後の1件
+        FK01.gcnnMain.RunSql("INSERT INTO D01_MIT_HD (KAISYA_CD, MDATA_NO, MIT_NO, DEN_YMD) VALUES " &
+                             "('0001', 990301, '990301', '20250110'), ('0001', 990302, '990302', '20250301')")
+        FK01.gcnnMain.RunSql("INSERT INTO D02_MIT_BD (KAISYA_CD, MDATA_NO, MIT_NO, MMEI_SEQ, LINE_NO) VALUES " &
+                             "('0001', 990301, '990301', 1, 1), ('0001', 990301, '990301', 2, 2), ('0001', 990302, '990302', 1, 1)")
+        FK01.gcnnMain.RunSql("INSERT INTO DR01_MIT_HD_LOG (KAISYA_CD, MDATA_NO, MIT_NO, DEN_YMD) VALUES ('0001', 990301, '990301', '20250110')")
+        '入金: 請求締切済みの請求先で、締日が基準日の月以前と、より後
+        FK01.gcnnMain.RunSql("INSERT INTO M63_SEQSK_ZAN (KAISYA_CD, SEQSK_CD, ST_SEZN_YMD) VALUES ('0001', 'TC30S', '20250531')")
+        FK01.gcnnMain.RunSql("INSERT INTO D71_NYUKN_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, SEQSK_CD, SIME_YMD) VALUES " &
+                             "('0001', 990311, 990311, '20250115', 'TC30S', '20250131'), ('0001', 990312, 990312, '20250401', 'TC30S', '20250430')")
+        FK01.gcnnMain.RunSql("INSERT INTO D72_NYUKN_BD (KAISYA_CD, DATA_NO, LINE_NO) VALUES ('0001', 990311, 1), ('0001', 990312, 1)")
+        '画面で入力した削除基準日(MDL_Main は他のプログラムにもあるので、C30 のものを名前で引く)
+        Type.GetType("MiteRio.MDL_Main, FkHb_C30", True).GetField("m_DelSetlYmd").SetValue(Nothing, "20250131")
+    End Sub
+
+    Private Sub Cleanup()
+        For Each t As String In {"D01_MIT_HD", "D02_MIT_BD", "DR01_MIT_HD_LOG"}
+            FK01.gcnnMain.RunSql("DELETE FROM " & t & " WHERE KAISYA_CD = '0001' AND MDATA_NO IN (990301, 990302)")
+        Next
+        FK01.gcnnMain.RunSql("DELETE FROM M63_SEQSK_ZAN WHERE KAISYA_CD = '0001' AND SEQSK_CD = 'TC30S'")
+        For Each t As String In {"D71_NYUKN_HD", "D72_NYUKN_BD"}
+            FK01.gcnnMain.RunSql("DELETE FROM " & t & " WHERE KAISYA_CD = '0001' AND DATA_NO IN (990311, 990312)")
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Cleanup()
+    End Sub
+
+    Private Shared Function Count(ByVal PI_Sql As String) As Integer
+        Dim ds As New DataSet
+        FK01.gcnnMain.ExecuteAdapter(PI_Sql, ds, "")
+        Return CInt(ds.Tables(0).Rows(0).Item(0))
+    End Function
+
+    <Fact>
+    Public Sub Estimates_and_receipts_up_to_the_cutoff_are_deleted_and_later_ones_kept()
+        Dim msg As String = ""
+        Assert.True(VoucherDeleter.DelDenpyo("見積", msg) = 0, msg)
+        Assert.Equal(0, Count("SELECT COUNT(*) FROM D01_MIT_HD WHERE KAISYA_CD = '0001' AND MDATA_NO = 990301"))
+        Assert.Equal(0, Count("SELECT COUNT(*) FROM D02_MIT_BD WHERE KAISYA_CD = '0001' AND MDATA_NO = 990301"))
+        Assert.Equal(0, Count("SELECT COUNT(*) FROM DR01_MIT_HD_LOG WHERE KAISYA_CD = '0001' AND MDATA_NO = 990301"))
+        Assert.Equal(1, Count("SELECT COUNT(*) FROM D01_MIT_HD WHERE KAISYA_CD = '0001' AND MDATA_NO = 990302"))
+        Assert.Equal(1, Count("SELECT COUNT(*) FROM D02_MIT_BD WHERE KAISYA_CD = '0001' AND MDATA_NO = 990302"))
+        '入金は請求締切済みで締日が基準日の月以前のものだけ(見積の削除は入金に触れない)
+        Assert.Equal(2, Count("SELECT COUNT(*) FROM D71_NYUKN_HD WHERE KAISYA_CD = '0001' AND DATA_NO IN (990311, 990312)"))
+        Assert.True(VoucherDeleter.DelDenpyo("入金", msg) = 0, msg)
+        Assert.Equal(0, Count("SELECT COUNT(*) FROM D71_NYUKN_HD WHERE KAISYA_CD = '0001' AND DATA_NO = 990311"))
+        Assert.Equal(0, Count("SELECT COUNT(*) FROM D72_NYUKN_BD WHERE KAISYA_CD = '0001' AND DATA_NO = 990311"))
+        Assert.Equal(1, Count("SELECT COUNT(*) FROM D71_NYUKN_HD WHERE KAISYA_CD = '0001' AND DATA_NO = 990312"))
+    End Sub
+
+End Class
