@@ -4,47 +4,11 @@ Partial Public Class FRM_LS01_001
     Inherits FRM_COM01_001
 
 #Region "定数宣言"
+    Private Const C_NORMAL As Integer = Com01Def.ERR_NORMAL         '正常終了
+    Private Const C_ERROR As Integer = -1                           'エラー
 
     '帳票セルスタイル名
 
-#End Region
-#Region "列挙体宣言"
-    ''' <summary>
-    ''' 画面モード
-    ''' </summary>
-    ''' <remarks></remarks>
-    Private Enum MyMode
-        InitErr                     '初期処理エラー
-        Init                        '初期入力
-        Hyoji                       '一覧表示
-    End Enum
-#End Region
-#Region "構造体宣言"
-    ''' <summary>
-    ''' Running totals for one grouping level. Each level is reused across groups, so it must be
-    ''' reset with Initialize before the next group starts adding.
-    ''' </summary>
-    Private Structure KeiStruct
-        Dim Sur As Decimal
-        Dim Insu As Decimal
-        Dim Jur As Decimal
-        Dim Kin As Decimal
-        Dim ZanSur As Decimal
-        Dim ZanInsu As Decimal
-        Dim ZanJur As Decimal
-        Dim ZanKin As Decimal
-
-        Public Sub Initialize()
-            Sur = 0D
-            Insu = 0D
-            Jur = 0D
-            Kin = 0D
-            ZanSur = 0D
-            ZanInsu = 0D
-            ZanJur = 0D
-            ZanKin = 0D
-        End Sub
-    End Structure
 #End Region
 #Region "変数宣言"
 

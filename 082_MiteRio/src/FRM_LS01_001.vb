@@ -62,12 +62,10 @@ Partial Public Class FRM_LS01_001
     Private Const C_STYLENAME_KOUSA As String = "styKousa"
 
     ''' <summary>
-    ''' Program ID of the order entry screen. Keep it in step with the executable name below, since
+    ''' Program ID of the order entry screen. Keep it in step with C_HTUINP_EXENAME (FkHb_D21.exe), since
     ''' both refer to the same program.
     ''' </summary>
     Private Const C_HTUINP_PGID As String = "D21"          '発注入力
-
-    Private Const C_HTUINP_EXENAME As String = "SeldaFen_D21.exe"          '発注入力
 
     ''' <summary>
     ''' Both file names begin with a backslash so they can be appended straight to a folder path

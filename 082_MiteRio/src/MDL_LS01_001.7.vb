@@ -93,7 +93,7 @@ Partial Module MDL_LS01_001
                             .AddHyoji(2, MakeCellDef("明細納期"))
                         Else
                             .AddHyoji(1, MakeCellDef("単位重量"))
-                            .AddHyoji(2, MakeCellDef("納期"))
+                            .AddHyoji(2, MakeCellDef("明細納期"))
                         End If
 
                         .AddHyoji(1, MakeCellDef("原区"))
@@ -184,7 +184,7 @@ Partial Module MDL_LS01_001
                             .AddHyoji(2, MakeCellDef("明細納期"))
                         Else
                             .AddHyoji(1, MakeCellDef("単位重量"))
-                            .AddHyoji(2, MakeCellDef("納期"))
+                            .AddHyoji(2, MakeCellDef("明細納期"))
                         End If
 
                         .AddHyoji(1, MakeCellDef("原区"))
@@ -270,7 +270,7 @@ Partial Module MDL_LS01_001
                             .AddHyoji(2, MakeCellDef("明細納期"))
                         Else
                             .AddHyoji(1, MakeCellDef("単位重量"))
-                            .AddHyoji(2, MakeCellDef("納期"))
+                            .AddHyoji(2, MakeCellDef("明細納期"))
                         End If
 
                         .AddHyoji(1, MakeCellDef("原区"))
@@ -340,7 +340,7 @@ Partial Module MDL_LS01_001
                         If gkinoHTU_USE_NOUKIMEISAI Then
                             .AddHyoji(1, MakeCellDef("明細納期"))
                         Else
-                            .AddHyoji(1, MakeCellDef("納期"))
+                            .AddHyoji(1, MakeCellDef("明細納期"))
                         End If
 
                         .AddHyoji(1, MakeCellDef("原区"))
@@ -399,7 +399,7 @@ Partial Module MDL_LS01_001
                         If gkinoHTU_USE_NOUKIMEISAI Then
                             .AddHyoji(1, MakeCellDef("明細納期"))
                         Else
-                            .AddHyoji(1, MakeCellDef("納期"))
+                            .AddHyoji(1, MakeCellDef("明細納期"))
                         End If
 
                         .AddHyoji(1, MakeCellDef("原区"))
@@ -453,7 +453,7 @@ Partial Module MDL_LS01_001
                         If gkinoHTU_USE_NOUKIMEISAI Then
                             .AddHyoji(1, MakeCellDef("明細納期"))
                         Else
-                            .AddHyoji(1, MakeCellDef("納期"))
+                            .AddHyoji(1, MakeCellDef("明細納期"))
                         End If
 
                         .AddHyoji(1, MakeCellDef("原区"))
@@ -514,7 +514,7 @@ Partial Module MDL_LS01_001
                         If gkinoHTU_USE_NOUKIMEISAI Then
                             .AddHyoji(1, MakeCellDef("明細納期"))
                         Else
-                            .AddHyoji(1, MakeCellDef("納期"))
+                            .AddHyoji(1, MakeCellDef("明細納期"))
                         End If
 
                         .AddHyoji(1, MakeCellDef("担当者名"))

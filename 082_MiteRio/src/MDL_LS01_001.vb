@@ -214,19 +214,19 @@ Partial Module MDL_LS01_001
             ' Key n uses MeisaiSortDef(n - 1), which relies on SetSortDef adding exactly three
             ' entries in key order.
             For intLoopMei = 1 To 3
-                If m_curJoken.Key.Item(intLoopMei) = "" Then
+                If m_curJoken.Key(intLoopMei) = "" Then
                     '' 印字位置の管理にも繋がるのでここで空白を設定
-                    m_curJoken.ColNm_Key.Item(intLoopMei) = ""
-                    m_curJoken.ColNm_KeyRm.Item(intLoopMei) = ""
+                    m_curJoken.ColNm_Key(intLoopMei) = ""
+                    m_curJoken.ColNm_KeyRm(intLoopMei) = ""
                 Else
                     If intLoopMei <> 1 Then
                         SQLSb.Append(", ")
                     End If
                     SQLSb.Append(MeisaiSortDef(intLoopMei - 1).Sort_SQL & " ASC ")
 
-                    m_curJoken.ColNm_Key.Item(intLoopMei) = MeisaiSortDef(intLoopMei - 1).KeyCd_FieldNm.Trim
-                    m_curJoken.ColNm_KeyRm.Item(intLoopMei) = MeisaiSortDef(intLoopMei - 1).KeyNm_FieldNm.Trim
-                    m_curJoken.ColNm_KeyIsDate.Item(intLoopMei) = MeisaiSortDef(intLoopMei - 1).isDate
+                    m_curJoken.ColNm_Key(intLoopMei) = MeisaiSortDef(intLoopMei - 1).KeyCd_FieldNm.Trim
+                    m_curJoken.ColNm_KeyRm(intLoopMei) = MeisaiSortDef(intLoopMei - 1).KeyNm_FieldNm.Trim
+                    m_curJoken.ColNm_KeyIsDate(intLoopMei) = MeisaiSortDef(intLoopMei - 1).isDate
                 End If
             Next
             ' Order number and line number break ties among equal sort keys, so the lines of one
@@ -274,7 +274,7 @@ GetData_End:
         For intLoop = 1 To 3
             Dim addDef As New MeisaiSortDef
             addDef.Initialize()
-            Select Case m_curJoken.Key.Item(intLoop)
+            Select Case m_curJoken.Key(intLoop)
                 Case "発注日"
                     addDef.KeyCd_SQL = "HH.DEN_YMD"
                     addDef.KeyNm_SQL = ""

@@ -54,11 +54,11 @@ Partial Module CellDefinitions
         If Not PI_Joken.ChgYmdFr = "" Then
             ' The lower bound is pinned to the start of the day and the upper bound to 23:59:59.
             ' This way the whole "to" day is included.
-            Sql.AppendLine("UH.CHG_YMD >= '" & SqlText(DateHelper.Com06_DayFmt(PI_Joken.ChgYmdFr)) & " 00:00:00' AND ")
+            Sql.AppendLine("UH.CHG_YMD >= '" & SqlText(Com06.Com06_DayFmt(PI_Joken.ChgYmdFr)) & " 00:00:00' AND ")
         End If
         '変更日付（至）
         If Not PI_Joken.ChgYmdTo = "" Then
-            Sql.AppendLine("UH.CHG_YMD <= '" & SqlText(DateHelper.Com06_DayFmt(PI_Joken.ChgYmdTo)) & " 23:59:59' AND ")
+            Sql.AppendLine("UH.CHG_YMD <= '" & SqlText(Com06.Com06_DayFmt(PI_Joken.ChgYmdTo)) & " 23:59:59' AND ")
         End If
 
         '伝票№（自）
@@ -102,7 +102,7 @@ Partial Module CellDefinitions
 
         '締日
         If Not PI_Joken.SimeYmd = "" Then
-            Sql.AppendLine("UH.SIME_YMD = '" & SqlText(DateHelper.Com06_DDto99(PI_Joken.SimeYmd)) & "' AND ")
+            Sql.AppendLine("UH.SIME_YMD = '" & SqlText(Com06.Com06_DDto99(PI_Joken.SimeYmd)) & "' AND ")
         End If
 
         '納入先コード
@@ -327,7 +327,7 @@ Partial Module CellDefinitions
 
         '入金グループ区分
         If Not PI_Joken.NyukinGrpKbn = "" Then
-            Sql.AppendLine("TK.NYUKIN_GRP_KBN = '" & DateHelper.Com06_ForSql(PI_Joken.NyukinGrpKbn, False) & "' AND ")
+            Sql.AppendLine("TK.NYUKIN_GRP_KBN = '" & Com06.Com06_ForSql(PI_Joken.NyukinGrpKbn, False) & "' AND ")
         End If
 
         '得意先事業所コード
@@ -433,7 +433,7 @@ Partial Module CellDefinitions
             ' Without tax-included output, tax slips are excluded. The DENKU join in
             ' MakeJoinTblSQL applies the same rule through the join condition.
             Sql.AppendLine(" NOT DN.ZEIDEN_FL = " & 1 & " AND ")
-        ElseIf PI_Joken.ZeiSyutuHou = AppDefinitions.genmZeiSansyutu.Gyou Then
+        ElseIf PI_Joken.ZeiSyutuHou = FKDef.genmZeiSansyutu.Gyou Then
             ' In per-line tax mode, tax slip rows are removed only when both ZEIOFF and ZEI are 0.
             ' Tax slip rows with either amount set are kept.
             Sql.AppendLine(" NOT (DN.ZEIDEN_FL = " & 1 & " AND UB.ZEIOFF = 0 AND UB.ZEI = 0 ) AND ")
@@ -447,7 +447,7 @@ Partial Module CellDefinitions
 
     '文字列リテラル用に値を変換する
     Private Function SqlText(ByVal value As String) As String
-        Return DateHelper.Com06_ForSql(value, False)
+        Return Com06.Com06_ForSql(value, False)
     End Function
 
     '数値リテラル用に値を変換する（数値でない場合は文字列リテラルとする）
@@ -502,13 +502,13 @@ Partial Module CellDefinitions
             Sql.AppendLine(" KESI.DATA_NO = UB.DATA_NO AND KESI.MEI_SEQ = UB.MEI_SEQ AND ")
             ' The work table is scoped by terminal ID and the logged-in company. Each terminal
             ' therefore reads only its own rows.
-            Sql.AppendLine(" KESI.TANID = '" & AppContext.gstrTanmatu & "' AND KESI.KAISYA_CD = '" & AppContext.gstrKaiCd & "' ")
+            Sql.AppendLine(" KESI.TANID = '" & FK01.gstrTanmatu & "' AND KESI.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
         End If
         Sql.AppendLine("LEFT JOIN M29_TANTO AS TN ON TN.TAN_CD = UH.TAN_CD AND TN.KAISYA_CD = UH.KAISYA_CD ")
 
         ' This join takes the company code from the application context instead of from the slip
         ' row.
-        Sql.AppendLine("LEFT JOIN M32_TOKSK AS SEQ ON SEQ.TOKSK_CD = UH.SEQSK_CD AND SEQ.KAISYA_CD = '" & AppContext.gstrKaiCd & "' ")
+        Sql.AppendLine("LEFT JOIN M32_TOKSK AS SEQ ON SEQ.TOKSK_CD = UH.SEQSK_CD AND SEQ.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
         Sql.AppendLine("LEFT JOIN M33_NOUNYUSAKI AS NN ON NN.NOUNYU_CD = UH.NOUNYU_CD AND NN.KAISYA_CD = UH.KAISYA_CD ")
         Sql.AppendLine("LEFT JOIN M27_TIKU AS TI ON  TI.TIKU_CD = UH.TIKU_CD AND TI.KAISYA_CD = UH.KAISYA_CD ")
 
@@ -528,7 +528,7 @@ Partial Module CellDefinitions
         Sql.AppendLine("LEFT JOIN M51_HIN_BNR AS HNB6 ON  HNB6.HIN_BNR_KBN = '6' AND  HNB6.HIN_BNR_CD = HN.HIN_BNR_CD6 AND HNB6.KAISYA_CD = HN.KAISYA_CD ")
 
         ' Like the SEQ join, this join takes the company code from the application context.
-        Sql.AppendLine("LEFT JOIN M31_TOKSK_BNR AS TKB ON  TKB.TOKSK_BNR_CD = TK.TOKSK_BNR_CD AND TKB.KAISYA_CD = '" & AppContext.gstrKaiCd & "' ")
+        Sql.AppendLine("LEFT JOIN M31_TOKSK_BNR AS TKB ON  TKB.TOKSK_BNR_CD = TK.TOKSK_BNR_CD AND TKB.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
         Sql.AppendLine("LEFT JOIN M29_TANTO AS TokTN ON TokTN.TAN_CD = TK.EIG_TNT_CD AND TokTN.KAISYA_CD = TK.KAISYA_CD ")
 
         Sql.AppendLine("LEFT JOIN M01_KAZEI_HD AS KZ ON  KZ.ZEIBUN = 1 AND KZ.KAZEI = UB.KAZEI_CD ")

@@ -55,7 +55,7 @@ Partial Module CellDefinitions
             objSB.AppendLine(" UB.MEI_SEQ, ")
             ' TAX_PROC_FL is used outside the SUMs, so it is in the GROUP BY. With the Black flag
             ' the line amount is KIN. Otherwise it is ZEIOFF plus IKKATUZEI.
-            objSB.AppendLine(" (CASE UH.TAX_PROC_FL WHEN " & genmZeiProc.Black & " THEN SUM(UB.KIN) ELSE (SUM(UB.ZEIOFF)+SUM(UB.IKKATUZEI)) END) AS KIN ")
+            objSB.AppendLine(" (CASE UH.TAX_PROC_FL WHEN " & FKDef.genmTaxProc.Mikaku & " THEN SUM(UB.KIN) ELSE (SUM(UB.ZEIOFF)+SUM(UB.IKKATUZEI)) END) AS KIN ")
             objSB.AppendLine("FROM ")
             objSB.AppendLine("D12_URI_BD AS UB ")
             objSB.AppendLine("INNER JOIN D11_URI_HD AS UH ON " & _
@@ -307,14 +307,14 @@ Partial Module CellDefinitions
         If PI_Joken.ZeiKomi = True Then
             If PI_Joken.SyukeiGokei = AggregationMode.gokei _
             Then
-                If PI_Joken.ZeiSyutuHou = AppDefinitions.genmZeiSansyutu.Gyou Then
+                If PI_Joken.ZeiSyutuHou = FKDef.genmZeiSansyutu.Gyou Then
                     objSB.AppendLine(" (UB.ZEIOFF + UB.ZEI) AS TARGET_KIN, ")
                 Else
-                    objSB.AppendLine("CASE UH.TAX_PROC_FL WHEN " & genmZeiProc.Black & " THEN UB.KIN ELSE (UB.ZEIOFF+UB.IKKATUZEI) END AS TARGET_KIN,")
+                    objSB.AppendLine("CASE UH.TAX_PROC_FL WHEN " & FKDef.genmTaxProc.Mikaku & " THEN UB.KIN ELSE (UB.ZEIOFF+UB.IKKATUZEI) END AS TARGET_KIN,")
                 End If
             Else
                 objSB.AppendLine(" (UB.ZEIOFF) AS TARGET_KIN, ")
-                If PI_Joken.ZeiSyutuHou = AppDefinitions.genmZeiSansyutu.Gyou Then
+                If PI_Joken.ZeiSyutuHou = FKDef.genmZeiSansyutu.Gyou Then
                     objSB.AppendLine(" (UB.ZEI) AS TARGET_ZEI,  ")
                 Else
                     objSB.AppendLine(" (UB.IKKATUZEI) AS TARGET_ZEI, ")
@@ -382,7 +382,7 @@ Partial Module CellDefinitions
                     If drTrg.Item("KEY1_CD").ToString.Trim = "" Then
                         drTrg.Item("KEY1_CD") = " "
                     Else
-                        drTrg.Item("KEY1_CD") = DateHelper.Com06_DayFmt(DateHelper.Com06_99toDD(drTrg.Item("KEY1_CD").ToString))
+                        drTrg.Item("KEY1_CD") = Com06.Com06_DayFmt(Com06.Com06_99toDD(drTrg.Item("KEY1_CD").ToString))
                     End If
                 End If
 
@@ -390,7 +390,7 @@ Partial Module CellDefinitions
                     If drTrg.Item("KEY2_CD").ToString.Trim = "" Then
                         drTrg.Item("KEY2_CD") = " "
                     Else
-                        drTrg.Item("KEY2_CD") = DateHelper.Com06_DayFmt(DateHelper.Com06_99toDD(drTrg.Item("KEY2_CD").ToString))
+                        drTrg.Item("KEY2_CD") = Com06.Com06_DayFmt(Com06.Com06_99toDD(drTrg.Item("KEY2_CD").ToString))
                     End If
                 End If
 
@@ -398,7 +398,7 @@ Partial Module CellDefinitions
                     If drTrg.Item("KEY3_CD").ToString.Trim = "" Then
                         drTrg.Item("KEY3_CD") = " "
                     Else
-                        drTrg.Item("KEY3_CD") = DateHelper.Com06_DayFmt(DateHelper.Com06_99toDD(drTrg.Item("KEY3_CD").ToString))
+                        drTrg.Item("KEY3_CD") = Com06.Com06_DayFmt(Com06.Com06_99toDD(drTrg.Item("KEY3_CD").ToString))
                     End If
                 End If
 
@@ -554,7 +554,7 @@ Partial Module CellDefinitions
         Else
             ' Example: ZEIOFF 1000 and GEN_ZEIOFF 667 give 33.3, which goes to COM07_RoundDecimal
             ' with zero digits and the Down mode.
-            Return RoundingHelper.COM07_RoundDecimal(Convert.ToDouble(((PI_Zeioff - PI_GenZeioff) / PI_Zeioff) * 100), 0, RoundingHelper.Com07_RoundKbn.Down, False) & "%"
+            Return Com07.COM07_RoundDecimal(Convert.ToDouble(((PI_Zeioff - PI_GenZeioff) / PI_Zeioff) * 100), 0, Com07.Com07_RoundKbn.Down, False) & "%"
         End If
 
     End Function

@@ -57,10 +57,10 @@ Partial Module CellDefinitions
             strSQL.AppendLine("SELECT * FROM C15_UNYO WITH (UPDLOCK) WHERE ")
             strSQL.AppendLine(" TAN_CD = '' AND ")
             strSQL.AppendLine(" PG_ID = 'LU01' AND ")
-            strSQL.AppendLine(" KAISYA_CD = '" & AppContext.gstrKaiCd & "' ")
+            strSQL.AppendLine(" KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
             ds = New DataSet
-            comRtn = AppContext.gcnnMain.ExecuteAdapter(strSQL.ToString, ds, "")
+            comRtn = FK01.gcnnMain.ExecuteAdapter(strSQL.ToString, ds, "")
             ' Any result below Ok counts as failure and is reported as a lock failure.
             If comRtn < Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "運用設定マスタのロックに失敗しました。"
@@ -388,8 +388,8 @@ Partial Module CellDefinitions
                 ' Single quotes in the value are doubled for the SQL literal. The N prefix keeps
                 ' Japanese text as Unicode.
                 strSQL.AppendLine(" UNYO_VAL = N'" & Replace(values(i), "'", "''") & "', ")
-                strSQL.AppendLine(" MNT_YMD = '" & AppContext.gcnnMain.GetSvrTime(False) & "', ")
-                strSQL.AppendLine(" INPMAN = '" & AppContext.gstrInpMan & "', ")
+                strSQL.AppendLine(" MNT_YMD = '" & FK01.gcnnMain.GetSvrTime(False) & "', ")
+                strSQL.AppendLine(" INPMAN = '" & FK01.gstrInpMan & "', ")
                 ' CNTER is raised on the update path only; the insert below does not set it.
                 strSQL.AppendLine(" CNTER = CNTER+1 ")
                 strSQL.AppendLine("WHERE ")
@@ -397,9 +397,9 @@ Partial Module CellDefinitions
                 strSQL.AppendLine(" UNYO_KEY = '" & keys(i) & "' AND ")
                 strSQL.AppendLine(" TAN_CD = '' AND ")
                 strSQL.AppendLine(" PG_ID = 'LU01' AND ")
-                strSQL.AppendLine(" KAISYA_CD = '" & AppContext.gstrKaiCd & "' ")
+                strSQL.AppendLine(" KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
-                comRtn = AppContext.gcnnMain.RunSql(strSQL.ToString, lngCount)
+                comRtn = FK01.gcnnMain.RunSql(strSQL.ToString, lngCount)
                 ' Exactly one row updated means the setting already existed.
                 If comRtn = Com01Def.Com01Err.Ok AndAlso lngCount = 1 Then
                     Continue For
@@ -417,17 +417,17 @@ Partial Module CellDefinitions
                     strSQL.AppendLine(" MNT_YMD , ")
                     strSQL.AppendLine(" INPMAN ")
                     strSQL.AppendLine(") VALUES ( ")
-                    strSQL.AppendLine("'" & AppContext.gstrKaiCd & "', 'LU01', ")
+                    strSQL.AppendLine("'" & FK01.gstrKaiCd & "', 'LU01', ")
                     strSQL.AppendLine("'" & keys(i) & "', ")
                     strSQL.AppendLine("'" & names(i) & "', ")
                     strSQL.AppendLine("N'" & Replace(values(i), "'", "''") & "', ")
-                    strSQL.AppendLine("'" & AppContext.gcnnMain.GetSvrTime(False) & "', ")
-                    strSQL.AppendLine("'" & AppContext.gcnnMain.GetSvrTime(False) & "', ")
-                    strSQL.AppendLine("'" & AppContext.gstrInpMan & "' ")
+                    strSQL.AppendLine("'" & FK01.gcnnMain.GetSvrTime(False) & "', ")
+                    strSQL.AppendLine("'" & FK01.gcnnMain.GetSvrTime(False) & "', ")
+                    strSQL.AppendLine("'" & FK01.gstrInpMan & "' ")
                     strSQL.AppendLine(")")
 
                     ' For the insert only the return code is checked, not the row count.
-                    comRtn = AppContext.gcnnMain.RunSql(strSQL.ToString, 0)
+                    comRtn = FK01.gcnnMain.RunSql(strSQL.ToString, 0)
                     If comRtn = Com01Def.Com01Err.Ok Then
                         Continue For
                     Else

@@ -206,7 +206,7 @@ Partial Module CellDefinitions
             Case "型番・規格"
                 ' The header comes from a setting rather than the item name. ID is still the item
                 ' name, so anything keyed on ID is unaffected.
-                mc_stcRet.JpnNm = AppContext.gstrKIKAKU_TITLE
+                mc_stcRet.JpnNm = FK01.gstrKIKAKU_TITLE
                 mc_stcRet.fieldSQL = "UB.KIKAKU"
                 mc_stcRet.fieldNm = "KIKAKU"
                 mc_stcRet.cellWidth = 100
@@ -399,37 +399,37 @@ Partial Module CellDefinitions
             Case "商品分類１名"
                 ' The header for each classification column comes from the matching AppContext
                 ' setting. ID stays the item name.
-                mc_stcRet.JpnNm = AppContext.gstrHIN_BNR1
+                mc_stcRet.JpnNm = FK01.gstrHIN_BNR1
                 mc_stcRet.fieldSQL = "ISNULL(HNB1.HIN_BNR_NM, '') AS HIN_BNR_NM1"
                 mc_stcRet.fieldNm = "HIN_BNR_NM1"
                 mc_stcRet.cellWidth = 90
 
             Case "商品分類２名"
-                mc_stcRet.JpnNm = AppContext.gstrHIN_BNR2
+                mc_stcRet.JpnNm = FK01.gstrHIN_BNR2
                 mc_stcRet.fieldSQL = "ISNULL(HNB2.HIN_BNR_NM, '') AS HIN_BNR_NM2"
                 mc_stcRet.fieldNm = "HIN_BNR_NM2"
                 mc_stcRet.cellWidth = 90
 
             Case "商品分類３名"
-                mc_stcRet.JpnNm = AppContext.gstrHIN_BNR3
+                mc_stcRet.JpnNm = FK01.gstrHIN_BNR3
                 mc_stcRet.fieldSQL = "ISNULL(HNB3.HIN_BNR_NM, '') AS HIN_BNR_NM3"
                 mc_stcRet.fieldNm = "HIN_BNR_NM3"
                 mc_stcRet.cellWidth = 90
 
             Case "商品分類４名"
-                mc_stcRet.JpnNm = AppContext.gstrHIN_BNR4
+                mc_stcRet.JpnNm = FK01.gstrHIN_BNR4
                 mc_stcRet.fieldSQL = "ISNULL(HNB4.HIN_BNR_NM, '') AS HIN_BNR_NM4"
                 mc_stcRet.fieldNm = "HIN_BNR_NM4"
                 mc_stcRet.cellWidth = 90
 
             Case "商品分類５名"
-                mc_stcRet.JpnNm = AppContext.gstrHIN_BNR5
+                mc_stcRet.JpnNm = FK01.gstrHIN_BNR5
                 mc_stcRet.fieldSQL = "ISNULL(HNB5.HIN_BNR_NM, '') AS HIN_BNR_NM5"
                 mc_stcRet.fieldNm = "HIN_BNR_NM5"
                 mc_stcRet.cellWidth = 90
 
             Case "商品分類６名"
-                mc_stcRet.JpnNm = AppContext.gstrHIN_BNR6
+                mc_stcRet.JpnNm = FK01.gstrHIN_BNR6
                 mc_stcRet.fieldSQL = "ISNULL(HNB6.HIN_BNR_NM, '') AS HIN_BNR_NM6"
                 mc_stcRet.fieldNm = "HIN_BNR_NM6"
                 mc_stcRet.cellWidth = 90

@@ -51,7 +51,7 @@ Partial Module CellDefinitions
 
                     ' JigyouCd is set from the login input only in LoginJigyou mode. In any other
                     ' mode it keeps the value from Initialize.
-                    If gunyKNSK_INIT_JIGYOU = AppDefinitions.genmKnskInitJigyou.LoginJigyou Then
+                    If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
                         PO_Joken.JigyouCd = gstrInpJigyou
                     End If
 
@@ -82,7 +82,7 @@ Partial Module CellDefinitions
                     PO_Joken.Key(3) = ""
                     PO_Joken.LineCount = 1
 
-                    If gunyKNSK_INIT_JIGYOU = AppDefinitions.genmKnskInitJigyou.LoginJigyou Then
+                    If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
                         PO_Joken.JigyouCd = gstrInpJigyou
                     End If
 
@@ -115,7 +115,7 @@ Partial Module CellDefinitions
                     PO_Joken.Key(3) = ""
                     PO_Joken.LineCount = 1
 
-                    If gunyKNSK_INIT_JIGYOU = AppDefinitions.genmKnskInitJigyou.LoginJigyou Then
+                    If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
                         PO_Joken.JigyouCd = gstrInpJigyou
                     End If
 
@@ -154,7 +154,7 @@ Partial Module CellDefinitions
                     PO_Joken.Key(3) = ""
                     PO_Joken.LineCount = 2
 
-                    If gunyKNSK_INIT_JIGYOU = AppDefinitions.genmKnskInitJigyou.LoginJigyou Then
+                    If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
                         PO_Joken.JigyouCd = gstrInpJigyou
                     End If
 
@@ -208,7 +208,7 @@ Partial Module CellDefinitions
                     PO_Joken.Key(3) = ""
                     PO_Joken.LineCount = 2
 
-                    If gunyKNSK_INIT_JIGYOU = AppDefinitions.genmKnskInitJigyou.LoginJigyou Then
+                    If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
                         PO_Joken.JigyouCd = gstrInpJigyou
                     End If
 
@@ -262,7 +262,7 @@ Partial Module CellDefinitions
                     PO_Joken.Key(3) = ""
                     PO_Joken.LineCount = 2
 
-                    If gunyKNSK_INIT_JIGYOU = AppDefinitions.genmKnskInitJigyou.LoginJigyou Then
+                    If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
                         PO_Joken.JigyouCd = gstrInpJigyou
                     End If
 
@@ -317,7 +317,7 @@ Partial Module CellDefinitions
                     PO_Joken.Key(1) = "得意先"
                     PO_Joken.Key(2) = "商品"
                     PO_Joken.Key(3) = ""
-                    If gunyKNSK_INIT_JIGYOU = AppDefinitions.genmKnskInitJigyou.LoginJigyou Then
+                    If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
                         PO_Joken.JigyouCd = gstrInpJigyou
                     End If
 
@@ -334,13 +334,13 @@ Partial Module CellDefinitions
                     PO_Joken.Key(1) = "税区分"
                     PO_Joken.Key(2) = "税率"
                     PO_Joken.Key(3) = ""
-                    If gunyKNSK_INIT_JIGYOU = AppDefinitions.genmKnskInitJigyou.LoginJigyou Then
+                    If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
                         PO_Joken.JigyouCd = gstrInpJigyou
                     End If
 
                     PO_Joken.SyukeiGokei = AggregationMode.gokei_zei
                     PO_Joken.ZeiKomi = True
-                    PO_Joken.ZeiSyutuHou = AppDefinitions.genmZeiSansyutu.Denpyo
+                    PO_Joken.ZeiSyutuHou = FKDef.genmZeiSansyutu.Denpyo
 
                 Case Else
                     PO_ErrMsg = "指定されたデフォルト条件はありません"

@@ -37,7 +37,7 @@ Partial Module CellDefinitions
         Dim KesiZan As Boolean      '消込状況-消し込み残
         Dim KaiPage As Boolean      '得意先ページ改ページ
         Dim ZeiKomi As Boolean      '消費税込み
-        Dim ZeiSyutuHou As AppDefinitions.genmZeiSansyutu '消費税計算方法
+        Dim ZeiSyutuHou As FKDef.genmZeiSansyutu '消費税計算方法
         Dim LineCount As Integer    '行数
         Dim Hyoji_1 As List(Of CellDef)   '表示項目、１行目
         Dim Hyoji_2 As List(Of CellDef)   '表示項目、２行目
@@ -159,7 +159,7 @@ Partial Module CellDefinitions
             LineCount = 2
             KaiPage = False
             ZeiKomi = True   '消費税込み
-            ZeiSyutuHou = AppDefinitions.genmZeiSansyutu.Denpyo
+            ZeiSyutuHou = FKDef.genmZeiSansyutu.Denpyo
             ' New lists replace any display items already added. Because Joken is a structure,
             ' copies taken before this call keep the old lists and arrays, and copies taken after
             ' share these ones.
@@ -465,11 +465,11 @@ Partial Module CellDefinitions
             strCol = ""
             ' Selected columns are joined with ", " in setting order. The joined text is also
             ' searched for MIKESI_KIN below.
-            For i = 0 To UBound(ExportColumnSettings.gusrFK12_ColSelect)
+            For i = 0 To UBound(FK12.gusrFK12_ColSelect)
                 If strCol <> "" Then
                     strCol &= ", "
                 End If
-                strCol &= ExportColumnSettings.gusrFK12_ColSelect(i).SqlColNm
+                strCol &= FK12.gusrFK12_ColSelect(i).SqlColNm
             Next
 
             ' "取消分（残額）" がカラムに含まれている場合、計算用Worktableを作成する。
@@ -553,35 +553,35 @@ Partial Module CellDefinitions
                 ' are doubled inside both literals.
                 strSQL.AppendLine("LEFT JOIN WLU01_URI_MIKESI AS KESI ON " & _
                                   " KESI.DATA_NO = UB.DATA_NO AND KESI.MEI_SEQ = UB.MEI_SEQ AND " & _
-                                  " KESI.TANID = '" & Replace(AppContext.gstrTanmatu, "'", "''") & "' AND KESI.KAISYA_CD = '" & Replace(AppContext.gstrKaiCd, "'", "''") & "' ")
+                                  " KESI.TANID = '" & Replace(FK01.gstrTanmatu, "'", "''") & "' AND KESI.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")
             End If
             ' Whatever MakeJokenSQL returns is followed directly by the company predicate on the
             ' next line, and no AND is added here, so its text has to leave the WHERE clause open
             ' for that predicate.
             strSQL.AppendLine("WHERE " & MakeJokenSQL(PI_Joken, False))
-            strSQL.AppendLine(" UH.KAISYA_CD = '" & Replace(AppContext.gstrKaiCd, "'", "''") & "' ")
+            strSQL.AppendLine(" UH.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")
             strSQL.AppendLine("ORDER BY ")
 
             ' Each chosen sort column ends with ", " and UB.DATA_NO always closes the list, so
             ' empty slots can be skipped without breaking the clause. The loop reads indexes 0 to
             ' 2, so the sort settings need at least three entries.
             For i = 0 To 2
-                If ExportColumnSettings.gintFK12_SortCol(i) <> "" Then
-                    strSQL.AppendLine(ExportColumnSettings.gintFK12_SortCol(i) & " " & ExportColumnSettings.gstrFK12_SortType(i) & ", ")
+                If FK12.gintFK12_SortCol(i) <> "" Then
+                    strSQL.AppendLine(FK12.gintFK12_SortCol(i) & " " & FK12.gstrFK12_SortType(i) & ", ")
                 End If
             Next
 
             strSQL.AppendLine(" UB.DATA_NO ASC ")
             ' LINE_NO is appended last only when it is not already one of the chosen sort columns,
             ' compared after Trim, so it never appears twice in ORDER BY.
-            If Trim(ExportColumnSettings.gintFK12_SortCol(0)) <> "UB.LINE_NO" And _
-                Trim(ExportColumnSettings.gintFK12_SortCol(1)) <> "UB.LINE_NO" And _
-                Trim(ExportColumnSettings.gintFK12_SortCol(2)) <> "UB.LINE_NO" Then
+            If Trim(FK12.gintFK12_SortCol(0)) <> "UB.LINE_NO" And _
+                Trim(FK12.gintFK12_SortCol(1)) <> "UB.LINE_NO" And _
+                Trim(FK12.gintFK12_SortCol(2)) <> "UB.LINE_NO" Then
                 strSQL.AppendLine(" , UB.LINE_NO ASC")
             End If
 
             '売上データを取り込む
-            If AppContext.gcnnMain.ExecuteAdapter(strSQL.ToString, PO_ds, "") < 0 Then
+            If FK01.gcnnMain.ExecuteAdapter(strSQL.ToString, PO_ds, "") < 0 Then
                 PO_ErrMsg = "売上データの読み込みに失敗しました"
                 Exit Try
             End If

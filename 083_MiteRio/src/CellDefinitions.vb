@@ -90,7 +90,7 @@ Partial Module CellDefinitions
                 ' With line-level tax, the tax-included amount is the pre-tax amount plus line
                 ' tax. Otherwise TAX_PROC_FL decides between KIN and the pre-tax amount plus the
                 ' lump-sum tax.
-                If m_curJoken.ZeiSyutuHou = AppDefinitions.genmZeiSansyutu.Gyou Then
+                If m_curJoken.ZeiSyutuHou = FKDef.genmZeiSansyutu.Gyou Then
                     selectFieldList.Add("(UB.ZEIOFF + UB.ZEI) AS TARGET_KIN")
                 Else
                     selectFieldList.Add("CASE UH.TAX_PROC_FL" & _
@@ -166,7 +166,7 @@ Partial Module CellDefinitions
             WSQL.Append("WHERE " & MakeJokenSQL(PI_Joken, False))
             ' MakeJokenSQL's text is followed directly by the company filter. Quotes in the
             ' company code are doubled to keep it a valid literal.
-            WSQL.AppendLine(" UH.KAISYA_CD = '" & Replace(AppContext.gstrKaiCd, "'", "''") & "' ")
+            WSQL.AppendLine(" UH.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")
 
             WSQL.Append("ORDER BY ")
             ' sortDefList(k - 1) pairs with Key(k) because SetSortDef adds exactly one entry per
@@ -190,7 +190,7 @@ Partial Module CellDefinitions
             ' stable order.
             WSQL.AppendLine(", UH.DATA_NO ASC, UB.LINE_NO ASC ")
 
-            If AppContext.gcnnMain.ExecuteAdapter(WSQL.ToString, PO_ds, "") < 0 Then
+            If FK01.gcnnMain.ExecuteAdapter(WSQL.ToString, PO_ds, "") < 0 Then
                 PO_ErrMsg = "売上データの読み込みに失敗しました"
                 Exit Try
             End If
@@ -293,42 +293,42 @@ Partial Module CellDefinitions
 
                 ' The product category labels are runtime values, not fixed text. Each one maps to
                 ' its own HNB join alias and numbered column names.
-                Case AppContext.gstrHIN_BNR1
+                Case FK01.gstrHIN_BNR1
                     d.KeyCd_SQL = "ISNULL(HNB1.HIN_BNR_CD, ' ') AS HIN_BNR_CD1"
                     d.KeyNm_SQL = "ISNULL(HNB1.HIN_BNR_NM, ' ') AS HIN_BNR_NM1"
                     d.Sort_SQL = "HNB1.HIN_BNR_CD"
                     d.KeyCd_FieldNm = "HIN_BNR_CD1"
                     d.KeyNm_FieldNm = "HIN_BNR_NM1"
 
-                Case AppContext.gstrHIN_BNR2
+                Case FK01.gstrHIN_BNR2
                     d.KeyCd_SQL = "ISNULL(HNB2.HIN_BNR_CD, ' ') AS HIN_BNR_CD2"
                     d.KeyNm_SQL = "ISNULL(HNB2.HIN_BNR_NM, ' ') AS HIN_BNR_NM2"
                     d.Sort_SQL = "HNB2.HIN_BNR_CD"
                     d.KeyCd_FieldNm = "HIN_BNR_CD2"
                     d.KeyNm_FieldNm = "HIN_BNR_NM2"
 
-                Case AppContext.gstrHIN_BNR3
+                Case FK01.gstrHIN_BNR3
                     d.KeyCd_SQL = "ISNULL(HNB3.HIN_BNR_CD, ' ') AS HIN_BNR_CD3"
                     d.KeyNm_SQL = "ISNULL(HNB3.HIN_BNR_NM, ' ') AS HIN_BNR_NM3"
                     d.Sort_SQL = "HNB3.HIN_BNR_CD"
                     d.KeyCd_FieldNm = "HIN_BNR_CD3"
                     d.KeyNm_FieldNm = "HIN_BNR_NM3"
 
-                Case AppContext.gstrHIN_BNR4
+                Case FK01.gstrHIN_BNR4
                     d.KeyCd_SQL = "ISNULL(HNB4.HIN_BNR_CD, ' ') AS HIN_BNR_CD4"
                     d.KeyNm_SQL = "ISNULL(HNB4.HIN_BNR_NM, ' ') AS HIN_BNR_NM4"
                     d.Sort_SQL = "HNB4.HIN_BNR_CD"
                     d.KeyCd_FieldNm = "HIN_BNR_CD4"
                     d.KeyNm_FieldNm = "HIN_BNR_NM4"
 
-                Case AppContext.gstrHIN_BNR5
+                Case FK01.gstrHIN_BNR5
                     d.KeyCd_SQL = "ISNULL(HNB5.HIN_BNR_CD, ' ') AS HIN_BNR_CD5"
                     d.KeyNm_SQL = "ISNULL(HNB5.HIN_BNR_NM, ' ') AS HIN_BNR_NM5"
                     d.Sort_SQL = "HNB5.HIN_BNR_CD"
                     d.KeyCd_FieldNm = "HIN_BNR_CD5"
                     d.KeyNm_FieldNm = "HIN_BNR_NM5"
 
-                Case AppContext.gstrHIN_BNR6
+                Case FK01.gstrHIN_BNR6
                     d.KeyCd_SQL = "ISNULL(HNB6.HIN_BNR_CD, ' ') AS HIN_BNR_CD6"
                     d.KeyNm_SQL = "ISNULL(HNB6.HIN_BNR_NM, ' ') AS HIN_BNR_NM6"
                     d.Sort_SQL = "HNB6.HIN_BNR_CD"

@@ -33,7 +33,7 @@ Public Class FRM_LU01_004
     'キーイベント
     Private Sub FRM_LU01_004_KeyDown(sender As Object, e As KeyEventArgs) Handles MyBase.KeyDown
         ' While the active control reports a dropdown open, F5 and Esc are left to it.
-        If ControlDefinitions.GetCustomControlIsDroppedDown(Me.ActiveControl) Then Return
+        If CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) Then Return
         If Me.Enabled Then
             Select Case e.KeyCode
                 Case Keys.F5

@@ -36,7 +36,7 @@ Module MDL_LU01_Main
     Public Const C_XLS_CONVERT_FILENM As String = "\FkHb_HenkanMacro.xlsm"
     Public Const C_XLS_CONVERT_MACRONM As String = "gSubConvert_FromVBReport"
     Private m_mutex As Threading.Mutex
-    Public m_frmSyori As ProgressForm = Nothing
+    Public m_frmSyori As FRM_COM09_001 = Nothing
     ''' <summary>
     ''' GoukeiStruct reads this to decide whether tax is summed and written, so it has to be set
     ''' before totals are built.
@@ -91,17 +91,17 @@ Module MDL_LU01_Main
                 Application.SetCompatibleTextRenderingDefault(False)
 
                 'プログラムID設定
-                AppContext.gstrPgID = C_PG_ID
+                FK01.gstrPgID = C_PG_ID
 
                 '共通変数モジュール初期処理
-                If AppContext.FK01_Initialize(True, strMsg) <> 0 Then
+                If FK01.FK01_Initialize(True, strMsg) <> 0 Then
                     ' Leaving here skips FK01_Finalize, but the Finally block still shows any
                     ' message in strMsg and releases the mutex.
                     Exit Sub
                 End If
 
                 '起動ログ出力
-                AppContext.FK01_WriteOpeLog("起動", "")
+                FK01.FK01_WriteOpeLog("起動", "")
 
                 ' If the form sets DialogResult to Abort while it is being constructed, the
                 ' message loop is skipped, but FK01_Finalize still runs.
@@ -113,7 +113,7 @@ Module MDL_LU01_Main
                 End Using
 
                 'フォームを閉じるときに共通変数を解放する
-                AppContext.FK01_Finalize()
+                FK01.FK01_Finalize()
             End If
 
         Catch ex As Exception
@@ -188,7 +188,7 @@ Module MDL_LU01_Main
             Me.BIKOU_3 = PI_Bikou3
         End Sub
 
-        Public Sub CopyItem(ByRef PI_Unyo As AppContext.gtypUnyoInfo)
+        Public Sub CopyItem(ByRef PI_Unyo As FK01.gtypUnyoInfo)
             Me.TAN_CD = PI_Unyo.TAN_CD
             Me.PGID = PI_Unyo.PGID
             Me.KEY_NM = PI_Unyo.KEY_NM             '機能条項キー名

@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On
 
 Partial Public Class SalesDetailForm
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 #Region "エクスポート定義"
 
     '******************************************************************************

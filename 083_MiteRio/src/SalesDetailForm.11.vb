@@ -9,7 +9,7 @@ Imports MiteRio.CellDefinitions
 Imports MiteRio.MDL_LU01_Main
 
 Partial Public Class SalesDetailForm
-    Inherits MiteRio.BaseReportForm
+    Inherits FRM_COM01_001
 
     '20090223 データエクスポート
 
@@ -26,29 +26,29 @@ Partial Public Class SalesDetailForm
             ' The file has four lines: the export file name, the column count, the tab-joined
             ' Excel data types, and the tab-joined decimal places. Column positions must line up
             ' across the last two lines.
-            Using sw As New System.IO.StreamWriter(AppContext.gstrMyTmpDirNm & "\\" & "wk_売上明細表ExpFmt.txt", False, System.Text.Encoding.GetEncoding("shift_jis"))
+            Using sw As New System.IO.StreamWriter(FK01.gstrMyTmpDirNm & "\\" & "wk_売上明細表ExpFmt.txt", False, System.Text.Encoding.GetEncoding("shift_jis"))
                 'ファイル名
-                sw.WriteLine(ExportColumnSettings.gstrFK12_ExportFileNm)
+                sw.WriteLine(FK12.gstrFK12_ExportFileNm)
                 '項目数
-                sw.WriteLine(UBound(ExportColumnSettings.gusrFK12_ColSelect) + 1)
+                sw.WriteLine(UBound(FK12.gusrFK12_ColSelect) + 1)
                 '項目データタイプ
                 Dim wkfmt As String = ""
                 Dim wkSyosuKeta As String = ""
                 Dim ii As Integer
-                For ii = 0 To UBound(ExportColumnSettings.gusrFK12_ColSelect)
+                For ii = 0 To UBound(FK12.gusrFK12_ColSelect)
                     If ii <> 0 Then
                         wkfmt = wkfmt & vbTab
                         wkSyosuKeta = wkSyosuKeta & vbTab
                     End If
-                    wkfmt = wkfmt & ExportColumnSettings.gusrFK12_ColSelect(ii).XlsDataType
+                    wkfmt = wkfmt & FK12.gusrFK12_ColSelect(ii).XlsDataType
                     '小数点以下桁数
-                    If ExportColumnSettings.gusrFK12_ColSelect(ii).SyosuKeta = 0 Then
+                    If FK12.gusrFK12_ColSelect(ii).SyosuKeta = 0 Then
                         ' A zero decimal count writes an empty field, not "0". The tab is still
                         ' added, so later columns keep their position. For example, counts 0, 2, 0
                         ' give the line tab, "2", tab.
                         wkSyosuKeta = wkSyosuKeta & ""
                     Else
-                        wkSyosuKeta = wkSyosuKeta & ExportColumnSettings.gusrFK12_ColSelect(ii).SyosuKeta
+                        wkSyosuKeta = wkSyosuKeta & FK12.gusrFK12_ColSelect(ii).SyosuKeta
                     End If
                 Next ii
                 sw.WriteLine(wkfmt)
@@ -75,7 +75,7 @@ Partial Public Class SalesDetailForm
                 ' Column 0 is skipped and the keys are shifted down by one. Grid column 1 is
                 ' stored as entry 0 under the section for the current criteria name.
                 For i As Integer = 1 To .ColumnCount - 1
-                    IniFileHelper.Com05_IniSet(AppContext.gstrMyPgIniFullPath, "売上明細表_" & m_curJoken.JokenNm & "_幅", i - 1, .Columns(i).Width.ToString)
+                    Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, "売上明細表_" & m_curJoken.JokenNm & "_幅", i - 1, .Columns(i).Width.ToString)
                 Next i
             End With
         Catch ex As Exception
@@ -100,7 +100,7 @@ Partial Public Class SalesDetailForm
         Try
             '初期化()
             PO_ErrMsg = ""
-            Using sw As New System.IO.StreamWriter(AppContext.gstrMyTmpDirNm & "\\" & "wk_売上明細表ExpData.txt", False, System.Text.Encoding.GetEncoding("shift_jis"))
+            Using sw As New System.IO.StreamWriter(FK01.gstrMyTmpDirNm & "\\" & "wk_売上明細表ExpData.txt", False, System.Text.Encoding.GetEncoding("shift_jis"))
                 pCODE_NM = ""
                 Dim ii As Integer        '項目数
                 Dim jj As Integer        '行数
@@ -108,11 +108,11 @@ Partial Public Class SalesDetailForm
 
                 '列名
 
-                For ii = 0 To UBound(ExportColumnSettings.gusrFK12_ColSelect)
+                For ii = 0 To UBound(FK12.gusrFK12_ColSelect)
                     If ii <> 0 Then
                         pCODE_NM = pCODE_NM & vbTab
                     End If
-                    pCODE_NM = pCODE_NM & ExportColumnSettings.gusrFK12_ColSelect(ii).JpnColNm
+                    pCODE_NM = pCODE_NM & FK12.gusrFK12_ColSelect(ii).JpnColNm
                 Next ii
                 sw.WriteLine(pCODE_NM)
                 '行データ
@@ -120,27 +120,27 @@ Partial Public Class SalesDetailForm
                     Call m_frmSyori.SetBarValue(.Rows.Count, 0, 0)
                     For jj = 0 To .Rows.Count - 1
                         pCODE_NM = ""
-                        For ii = 0 To UBound(ExportColumnSettings.gusrFK12_ColSelect)
+                        For ii = 0 To UBound(FK12.gusrFK12_ColSelect)
                             If ii <> 0 Then
                                 pCODE_NM = pCODE_NM & vbTab
                             End If
                             '出力
                             dataCol = ii + 2
                             '項目データタイプが文字列タイプ かつ 書式指定がある場合
-                            If ExportColumnSettings.gusrFK12_ColSelect(ii).XlsDataType = ExportColumnSettings.enmExpExcelFormat.xlGeneral And ExportColumnSettings.gusrFK12_ColSelect(ii).FormatStr <> "" Then
+                            If FK12.gusrFK12_ColSelect(ii).XlsDataType = FK12.enmExpExcelFormat.xlGeneral And FK12.gusrFK12_ColSelect(ii).FormatStr <> "" Then
                                 ' Table column ii + 2 feeds export column ii, so the first two
                                 ' columns of the dataset table are never exported. The column
                                 ' order must match gusrFK12_ColSelect.
                                 If Not .Rows(jj).IsNull(dataCol) Then
-                                    pCODE_NM = pCODE_NM & Format(.Rows(jj).Item(dataCol), ExportColumnSettings.gusrFK12_ColSelect(ii).FormatStr)
+                                    pCODE_NM = pCODE_NM & Format(.Rows(jj).Item(dataCol), FK12.gusrFK12_ColSelect(ii).FormatStr)
                                 Else
                                     ' A null value in a formatted column is written as zero in
                                     ' that format, so the field is never blank.
-                                    pCODE_NM = pCODE_NM & Format(0, ExportColumnSettings.gusrFK12_ColSelect(ii).FormatStr)
+                                    pCODE_NM = pCODE_NM & Format(0, FK12.gusrFK12_ColSelect(ii).FormatStr)
                                 End If
                             Else
-                                If ExportColumnSettings.gusrFK12_ColSelect(ii).SaveColNm = "SIME_YMD" Then    '締日
-                                    pCODE_NM = pCODE_NM & DateHelper.Com06_99toDD(.Rows(jj).Item(dataCol))
+                                If FK12.gusrFK12_ColSelect(ii).SaveColNm = "SIME_YMD" Then    '締日
+                                    pCODE_NM = pCODE_NM & Com06.Com06_99toDD(.Rows(jj).Item(dataCol))
                                 Else
                                     If Not .Rows(jj).IsNull(dataCol) Then
                                         ' Line breaks inside a value become spaces, so each data
@@ -180,12 +180,12 @@ Partial Public Class SalesDetailForm
     Private Sub cboJoken_DropDownOpening(sender As Object, e As DropDownOpeningEventArgs) Handles cboJoken.DropDownOpening
         '条件選択DropDown
         Dim wkerr1 As String = ""
-        Dim frmJoken As JokenSelectionForm = Nothing
+        Dim frmJoken As FRM_FK12_002 = Nothing
         Try
             ' Cancelling the built-in drop-down means the selection dialog is the only way to
             ' choose criteria.
             e.Cancel = True
-            frmJoken = New JokenSelectionForm(cboJoken.Text(), m_defaultJoken)
+            frmJoken = New FRM_FK12_002(cboJoken.Text(), m_defaultJoken)
             If frmJoken.ShowDialog(Me) = DialogResult.OK Then
                 ' This must run before JokenSelectChanged, while m_curJoken still holds the old
                 ' criteria. Otherwise the widths would be stored under the new name.

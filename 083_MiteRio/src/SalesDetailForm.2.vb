@@ -3,7 +3,7 @@ Imports GrapeCity.Win.Editors
 Imports System.Text
 
 Partial Public Class SalesDetailForm
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 
     Private m_cellList As New List(Of CellDefinitions.CellDef)
     Private _subtotalGroups As KeiStruct() = New KeiStruct(4) {}
@@ -69,7 +69,7 @@ Partial Public Class SalesDetailForm
                 Me.chkPreview.Checked = True
             End If
 
-            m_ExcelTemplateNm = "SeldaFen_ListFmt" & gstrPgID & "_" & gstrPgNm & ".xlsx"
+            m_ExcelTemplateNm = "FkHb_ListFmt" & gstrPgID & "_" & gstrPgNm & ".xlsx"
 
 
             ' Docking is laid out from the back of the z-order. This order lays out the title
@@ -93,7 +93,7 @@ Partial Public Class SalesDetailForm
 
             'コンボ初期化
             CellDefinitions.SetSortCombo(cboKey1, cboKey2, cboKey3)
-            BusinessUnitHelper.FK04_SetCombo_Jigyou(True, grCd, BusinessUnitCombo)
+            FK04.FK04_SetCombo_Jigyou(True, grCd, BusinessUnitCombo)
 
             ' The first entry is passed to ReadZenkaiNm as the default report name.
             m_defaultJoken.Clear()
@@ -117,7 +117,7 @@ Partial Public Class SalesDetailForm
             With txtSunpou1
                 .orgMaxValue = 999999.99D
                 .orgMinValue = 0.0D
-                .SetDisplayFields(msCls.FixedPoint, ",")
+                .SetDisplayFields(2, ",")
                 .SetInputFields(6, 2, "")
                 .AllowDeleteToNull = True
                 .Text = ""
@@ -125,7 +125,7 @@ Partial Public Class SalesDetailForm
             With txtSunpou2
                 .orgMaxValue = 999999.99D
                 .orgMinValue = 0.0D
-                .SetDisplayFields(msCls.FixedPoint, ",")
+                .SetDisplayFields(2, ",")
                 .SetInputFields(6, 2, "")
                 .AllowDeleteToNull = True
                 .Text = ""
@@ -179,7 +179,7 @@ Partial Public Class SalesDetailForm
             End If
 
             'アシスト対応用のアクセサブルネームをくっつけていく
-            ControlDefinitions.SetShortcuts(Me, Me.GcShortcut1, Nothing, True)
+            CtlDef.SetShortcuts(Me, Me.GcShortcut1, Nothing, True)
 
             'コントロール初期化
             SubChangeMode(MyMode.Init)
@@ -253,7 +253,7 @@ Partial Public Class SalesDetailForm
     ''' <remarks></remarks>
     Private Sub FRM_LU01_001_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         ' While a custom control's dropdown is open, F1 is left to that control.
-        If ControlDefinitions.GetCustomControlIsDroppedDown(Me.ActiveControl) Then Exit Sub
+        If CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) Then Exit Sub
         ' A disabled form ignores F1, so no search can start during one.
         If Me.Enabled = True Then
             Select Case e.KeyCode

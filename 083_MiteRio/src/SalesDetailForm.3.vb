@@ -1,7 +1,7 @@
 Imports FarPoint.Win.Spread
 
 Partial Public Class SalesDetailForm
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 
 #Region "宣言"
 
@@ -93,10 +93,10 @@ Partial Public Class SalesDetailForm
                 Exit Sub
             End If
 
-            AppContext.FK01_WriteOpeLog("集計", cboJoken.Text & ", 売上日:  " & txtDenYmdFr.Text & " ～ " & txtDenYmdTo.Text & ", 得意先コード: " & txtTokskCd.Text)
+            FK01.FK01_WriteOpeLog("集計", cboJoken.Text & ", 売上日:  " & txtDenYmdFr.Text & " ～ " & txtDenYmdTo.Text & ", 得意先コード: " & txtTokskCd.Text)
 
             ' The progress form has two phases, data fetch and then display.
-            m_frmSyori = New ProgressForm(Me, True, New String() {"データ取得中", "データ表示中"})
+            m_frmSyori = New FRM_COM09_001(Me, True, New String() {"データ取得中", "データ表示中"})
             m_frmSyori.SetBarValue(1, 0, 0)
 
             spdMain.Visible = False
@@ -181,7 +181,7 @@ Partial Public Class SalesDetailForm
             spdMain.ActiveSheet.SetActiveCell(0, 0)
             spdMain.ShowActiveCell(FarPoint.Win.Spread.VerticalPosition.Nearest, FarPoint.Win.Spread.HorizontalPosition.Nearest)
 
-            AppContext.FK01_FncToTopGamen(Me.Handle, ERRMSG)
+            FK01.FK01_FncToTopGamen(Me.Handle, ERRMSG)
             m_frmSyori.Close()
             ' The field is cleared after closing so Finally does not close the form a second time.
             m_frmSyori = Nothing
@@ -200,7 +200,7 @@ Partial Public Class SalesDetailForm
             ' message below.
             Try
                 If m_frmSyori IsNot Nothing Then
-                    AppContext.FK01_FncToTopGamen(Me.Handle, "")
+                    FK01.FK01_FncToTopGamen(Me.Handle, "")
                     m_frmSyori.Close()
                     m_frmSyori = Nothing
                 End If
@@ -265,15 +265,15 @@ Partial Public Class SalesDetailForm
                                               True, True, True,
                                               FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.UseRegional) <> 0 Then GoTo PROC_EXIT
             '単価   巨大ゼロ表示
-            If SpdComm.AddNamedStyle_Currency(spdMain, C_STYLENAME_TANKA, AppContext.gKetaTANKA_SYOSU_DISP, -999999999, 999999999, True, ERRMSG,
+            If SpdComm.AddNamedStyle_Currency(spdMain, C_STYLENAME_TANKA, FK01.gKetaTANKA_SYOSU_DISP, -999999999, 999999999, True, ERRMSG,
                                               True, True, True,
                                               FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.UseRegional) <> 0 Then GoTo PROC_EXIT
             '数量 巨大ゼロ表示
-            If SpdComm.AddNamedStyle_Currency(spdMain, C_STYLENAME_SUR, AppContext.gKetaSUR_SYOSU_DISP, -9999999, 9999999, True, ERRMSG,
+            If SpdComm.AddNamedStyle_Currency(spdMain, C_STYLENAME_SUR, FK01.gKetaSUR_SYOSU_DISP, -9999999, 9999999, True, ERRMSG,
                                               True, True, True,
                                               FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.UseRegional) <> 0 Then GoTo PROC_EXIT
             '重量  巨大ゼロ表示
-            If SpdComm.AddNamedStyle_Currency(spdMain, C_STYLENAME_JUR, AppContext.gKetaJUR_SYOSU_DISP, -9999999, 9999999, True, ERRMSG,
+            If SpdComm.AddNamedStyle_Currency(spdMain, C_STYLENAME_JUR, FK01.gKetaJUR_SYOSU_DISP, -9999999, 9999999, True, ERRMSG,
                                               True, True, True,
                                               FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.UseRegional) <> 0 Then GoTo PROC_EXIT
             '数量（積数)　巨大ゼロ表示

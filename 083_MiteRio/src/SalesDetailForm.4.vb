@@ -1,7 +1,7 @@
 Imports FarPoint.Win.Spread
 
 Partial Public Class SalesDetailForm
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
     '売上明細表 帳票作成
 
 #Region "========== フォームメンバー ================================================="

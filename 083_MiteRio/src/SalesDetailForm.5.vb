@@ -11,7 +11,7 @@ Imports System.Drawing.Printing
 
 
 Partial Public Class SalesDetailForm
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 
 
 #Region " SpdWriteKeisen "

@@ -10,7 +10,7 @@ Imports MiteRio.Com09
 Imports FarPoint.Win.Spread
 
 Partial Public Class SalesDetailForm
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 
     '-----------------------------------------------------------------------
     '
@@ -304,7 +304,7 @@ Partial Public Class SalesDetailForm
             frmFK11 = New FRM_FK12_001("LU01", "売上明細表")
 
             '処理ボタン使用不能にする
-            SyoriBtnChg(BaseReportForm.SyoriBtnIdxCom.F9, BaseReportForm.SyoriBtnState.InUse)
+            SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F9, SyoriBtnState.InUse)
 
             If frmFK11.ShowDialog(Me) <> DialogResult.OK Then
                 Exit Sub
@@ -314,10 +314,10 @@ Partial Public Class SalesDetailForm
             frmFK11 = Nothing
 
             '処理ボタン使用可能にする
-            SyoriBtnChg(BaseReportForm.SyoriBtnIdxCom.F9, BaseReportForm.SyoriBtnState.CanUse)
+            SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F9, SyoriBtnState.CanUse)
 
             '処理中ウィンドウを開く
-            m_frmSyori = New ProgressForm(Me, True, {"データ取得中", "データ出力中"})
+            m_frmSyori = New FRM_COM09_001(Me, True, {"データ取得中", "データ出力中"})
             m_frmSyori.SetBarValue(1, 0, 0)
 
             ' The export uses the current screen values, not the conditions of the last search, so
@@ -332,7 +332,7 @@ Partial Public Class SalesDetailForm
             m_curJoken.ChgYmdTo = Trim(ChgDateToBox.Text)
 
             '操作ログ出力
-            AppContext.FK01_WriteOpeLog("出力",
+            FK01.FK01_WriteOpeLog("出力",
                                    "売上日: " & txtDenYmdFr.Text & " ～ " & txtDenYmdTo.Text &
                                    ", 得意先コード: " & txtTokskCd.Text
             )
@@ -389,7 +389,7 @@ Partial Public Class SalesDetailForm
             arg_dataFullPath(1) = dataFullPath
 
             ' Any message the macro call sets in strMsg is shown by Finally.
-            iRet = COM08_RunMacro(gstrXlsDirNm, "\SeldaFen_ListFmtMeisai.xlsm", "gSubMeisai_Exoprt", gstrFK12_ExportFileNm, strMsg, arg_dataFullPath)
+            iRet = COM08_RunMacro(gstrXlsDirNm, "\FkHb_ListFmtMeisai.xlsm", "gSubMeisai_Exoprt", gstrFK12_ExportFileNm, strMsg, arg_dataFullPath)
 
         Catch ex As Exception
             Dim st As StackTrace = New StackTrace()
@@ -399,7 +399,7 @@ Partial Public Class SalesDetailForm
         Finally
 
             '処理ボタン使用可能にする
-            SyoriBtnChg(BaseReportForm.SyoriBtnIdxCom.F9, BaseReportForm.SyoriBtnState.CanUse)
+            SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F9, SyoriBtnState.CanUse)
 
             Try
                 If dtData IsNot Nothing Then
@@ -482,13 +482,13 @@ Partial Public Class SalesDetailForm
 
             ' The default printer is switched for the print. Finally restores gstrDefaultPrinterNm
             ' on every path.
-            AppContext.FK01_SetDefaultPrinter(usePrinterNm)
+            FK01.FK01_SetDefaultPrinter(usePrinterNm)
 
             ' PrintCommon builds the report in XlsxReport1 before its document is fetched below.
             If PrintCommon(False, strMsg) < 0 Then Exit Sub
 
             'プレビュー画面起動
-            AppContext.FK01_WriteOpeLog("印刷", cboJoken.Text + ", 売上日: " + txtDenYmdFr.Text + " ～ " + txtDenYmdTo.Text)
+            FK01.FK01_WriteOpeLog("印刷", cboJoken.Text + ", 売上日: " + txtDenYmdFr.Text + " ～ " + txtDenYmdTo.Text)
 
             Dim frmPreview As New FRM_COM01_Preview("売上明細表",
                                                     gstrMyTmpDirNm & "\売上明細表",
@@ -512,7 +512,7 @@ Partial Public Class SalesDetailForm
             strMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod().ReflectedType.ToString & vbCrLf & sf.GetMethod().Name()
             Exit Sub
         Finally
-            AppContext.FK01_SetDefaultPrinter(gstrDefaultPrinterNm)
+            FK01.FK01_SetDefaultPrinter(gstrDefaultPrinterNm)
             Try
                 If m_frmSyori IsNot Nothing Then
                     'トップ画面にフォーカスを移す
@@ -554,7 +554,7 @@ Partial Public Class SalesDetailForm
             Me.Cursor = Cursors.WaitCursor
 
             '操作ログ出力
-            AppContext.FK01_WriteOpeLog("エクセル", cboJoken.Text + ", 売上日: " + txtDenYmdFr.Text + " ～ " + txtDenYmdTo.Text)
+            FK01.FK01_WriteOpeLog("エクセル", cboJoken.Text + ", 売上日: " + txtDenYmdFr.Text + " ～ " + txtDenYmdTo.Text)
 
             '上部にセットするタイトルの作成・セット
             m_prtJoken.Length = 0
@@ -668,7 +668,7 @@ Partial Public Class SalesDetailForm
             End If
 
             '処理中ウィンドウを開く
-            m_frmSyori = New ProgressForm(Me, True, {"データ出力中"})
+            m_frmSyori = New FRM_COM09_001(Me, True, {"データ出力中"})
             m_frmSyori.SetBarValue(1, 0, 0)
 
             '帳票を印刷する

@@ -3,7 +3,7 @@ Imports System.Text
 Imports AdvanceSoftware.VBReport
 
 Partial Public Class SalesDetailForm
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 
     ' データセット
 
@@ -163,7 +163,7 @@ Partial Public Class SalesDetailForm
                         End If
                     End If
 
-                    m_frmSyori.CountUp()
+                    m_frmSyori.CountUp(0)
                     ' DoEvents lets the cancel click be handled. Cancel is checked once per row,
                     ' so the current row is always finished first.
                     System.Windows.Forms.Application.DoEvents()

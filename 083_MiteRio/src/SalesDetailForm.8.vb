@@ -7,7 +7,7 @@ Imports AdvanceSoftware.VBReport
 
 
 Partial Public Class SalesDetailForm
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 
 
     '********************************************************************************
@@ -114,7 +114,7 @@ Partial Public Class SalesDetailForm
                 ' The bar's maximum is the row count, and each row advances it by one through
                 ' CountUp.
                 MDL_LU01_Main.m_frmSyori.SetBarValue(tb.Rows.Count, 0, 0)
-                .FileName = AppContext.gstrXlsDirNm & "\" & MDL_LU01_Main.m_ExcelTemplateNm
+                .FileName = FK01.gstrXlsDirNm & "\" & MDL_LU01_Main.m_ExcelTemplateNm
                 .Report.Start(ReportMode.Speed, "売上明細表")
                 .Report.File()
 
@@ -126,8 +126,8 @@ Partial Public Class SalesDetailForm
 
                 ' These header cells are filled again after each page break in KaiPageGoukei, so
                 ' keep both lists the same.
-                .Cell("**会社コード", 0, 0).Value = AppContext.gstrKaiCd
-                .Cell("**会社略名", 0, 0).Value = AppContext.gstrKaiRyk
+                .Cell("**会社コード", 0, 0).Value = FK01.gstrKaiCd
+                .Cell("**会社略名", 0, 0).Value = FK01.gstrKaiRyk
                 .Cell("**条件", 0, 0).Value = m_prtJoken.ToString
                 .Cell("**並べ替え１タイトル", 0, 0).Value = MDL_LU01_Main.m_curJoken.Key(1)
                 .Cell("**並べ替え２タイトル", 0, 0).Value = MDL_LU01_Main.m_curJoken.Key(2)
@@ -242,8 +242,8 @@ Exit_PrintDataGoukei:
                 'ヘッダー分はリピートする
                 .Page.Repeat(1, INT_PAGE)
 
-                .Cell("**会社コード", 0, 0).Value = AppContext.gstrKaiCd
-                .Cell("**会社略名", 0, 0).Value = AppContext.gstrKaiRyk
+                .Cell("**会社コード", 0, 0).Value = FK01.gstrKaiCd
+                .Cell("**会社略名", 0, 0).Value = FK01.gstrKaiRyk
                 .Cell("**条件", 0, 0).Value = m_prtJoken.ToString
                 .Cell("**並べ替え１タイトル", 0, 0).Value = MDL_LU01_Main.m_curJoken.Key(1)
                 .Cell("**並べ替え２タイトル", 0, 0).Value = MDL_LU01_Main.m_curJoken.Key(2)
@@ -307,9 +307,9 @@ Exit_PrintDataGoukei:
                 End If
                 .Cell("**並べ替え３コード", 0, xlsOutRow).Value = CStr(PI_row("KEY3_CD")).Trim
                 .Cell("**並べ替え３名称", 0, xlsOutRow).Value = CStr(PI_row("KEY3_NM"))
-                .Cell("**員数", 0, xlsOutRow).Attr.Format = AppContext.gstrFmtSurSyosuDisp
+                .Cell("**員数", 0, xlsOutRow).Attr.Format = FK01.gstrFmtSurSyosuDisp
                 .Cell("**員数", 0, xlsOutRow).Value = PI_row("INSU")
-                .Cell("**重量", 0, xlsOutRow).Attr.Format = AppContext.gstrFmtJurSyosuDisp
+                .Cell("**重量", 0, xlsOutRow).Attr.Format = FK01.gstrFmtJurSyosuDisp
                 .Cell("**重量", 0, xlsOutRow).Value = PI_row("JUR")
                 .Cell("**金額", 0, xlsOutRow).Attr.Format = "#,##0"
                 .Cell("**金額", 0, xlsOutRow).Value = PI_row("TARGET_KIN")

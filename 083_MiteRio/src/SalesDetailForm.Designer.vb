@@ -3,7 +3,7 @@ Imports FarPoint.Win.Spread
 Imports FarPoint.CalcEngine
 
 Partial Class SalesDetailForm
-    Inherits MiteRio.BaseReportForm
+    Inherits FRM_COM01_001
 
     'メモ: 以下のプロシージャは Windows フォーム デザイナで必要です。
     'Windows フォーム デザイナを使用して変更できます。  

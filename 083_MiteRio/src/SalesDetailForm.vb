@@ -4,7 +4,7 @@ Imports FarPoint.Win.Spread
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class SalesDetailForm
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 
     'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
     <System.Diagnostics.DebuggerNonUserCode()> _
@@ -84,7 +84,7 @@ Partial Public Class SalesDetailForm
     Private Const C_STYLENAME_KOUSA As String = "styKousa"                                  '差異型
 
     Private Const C_URIINP_PGID As String = "D11"       '売上入力
-    Private Const C_URIINP_EXENAME As String = "SeldaFen_D11.exe"
+    Private Const C_URIINP_EXENAME As String = "FkHb_D11.exe"
 
     '表明細定義
     Private Const C_DSN_HYO_START_ROW As Integer = 8                                        '1ページ分の先頭行位置

@@ -69,7 +69,7 @@ Partial Public Class FRM_M32_001
 
                             ' Only rows with an action are collected. Unchanged rows never reach
                             ' the database.
-                            If gtypWriteData.KousinSiji = MstDef.defKousin.None Then
+                            If gtypWriteData.KousinSiji = MstDef.defKousin.Skip Then
 
                                 '更新なし
 

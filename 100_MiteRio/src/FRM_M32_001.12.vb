@@ -307,15 +307,15 @@ Partial Public Class FRM_M32_001
                 cboChuketD.Text = ""
                 ' First two characters go to the month and last two to the day, e.g. "0315" gives
                 ' "03" and "15".
-                cboChuketM.Text = Left(myData.CHUKET_MD, 2)
-                cboChuketD.Text = Right(myData.CHUKET_MD, 2)
+                cboChuketM.Text = Strings.Left(myData.CHUKET_MD, 2)
+                cboChuketD.Text = Strings.Right(myData.CHUKET_MD, 2)
                 txtChuketKaisyuCd.Text = myData.CHUKET_KAISYU_CD
                 txtChuketKaisyuCd.m_Rm = myData.CHUKET_KAISYU_NM
                 '本決
                 cboHonketM.Text = ""
                 cboHonketD.Text = ""
-                cboHonketM.Text = Left(myData.HONKET_MD, 2)
-                cboHonketD.Text = Right(myData.HONKET_MD, 2)
+                cboHonketM.Text = Strings.Left(myData.HONKET_MD, 2)
+                cboHonketD.Text = Strings.Right(myData.HONKET_MD, 2)
                 txtHonketKaisyuCd.Text = myData.HONKET_KAISYU_CD
                 txtHonketKaisyuCd.m_Rm = myData.HONKET_KAISYU_NM
                 txtYsn_t_day.Text = Trim(myData.YSN_T_DAY)

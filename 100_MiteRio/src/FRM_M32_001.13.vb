@@ -63,7 +63,7 @@ Partial Public Class FRM_M32_001
 
             ' After a successful save, the screen returns to whichever panel m_curTaisyo records,
             ' either the list or the single-record view.
-            If m_curTaisyo = enmTaisyo.ItiranMode Then
+            If m_curTaisyo = enmTaisyo.Itiran Then
                 '一覧表示パネルを表示する
                 Call ShowItiranPanel()
             Else

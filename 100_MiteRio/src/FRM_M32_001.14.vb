@@ -1,12 +1,11 @@
 Option Explicit On
 Option Strict On
 
-Imports LornefenFK.FKDef
-Imports LornefenFK.MstDef
-Imports LornefenFK.FK_CLS1
+Imports MiteRio.FKDef
+Imports MiteRio.MstDef
 
 Partial Public Class FRM_M32_001
-    Inherits LornefenFK.FRM_COM01_001
+    Inherits MiteRio.FRM_COM01_001
 
 #Region "親項目情報"
     ''' <summary>

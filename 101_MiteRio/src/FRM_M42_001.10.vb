@@ -126,14 +126,14 @@ Partial Public Class FRM_M42_001
 
             End If
             ' Per-occurrence payment cannot use out-of-payment tax processing.
-            If radSimeTudo.Checked = True And CInt(cboTaxProcFl.SelectedItem.Tag) = FKDef.gemtTaxProcFl.Out Then
+            If radSimeTudo.Checked = True And CInt(cboTaxProcFl.SelectedItem.Tag) = FKDef.genmTaxProcFl.SeiqSoto Then
 
                 strErrMsg = "都度支払の場合、税処理区分で支払時外税は選択できません"
                 Me.ActiveControl = cboTaxProcFl
                 Exit Try
 
             End If
-            If CInt(cboTaxProcFl.SelectedItem.Tag) = FKDef.gemtTaxProcFl.Out And CInt(cboGenkakeFl.SelectedItem.Tag) = FKDef.gemtGenkakeFl.Genkin Then
+            If CInt(cboTaxProcFl.SelectedItem.Tag) = FKDef.genmTaxProcFl.SeiqSoto And CInt(cboGenkakeFl.SelectedItem.Tag) = FKDef.genmGenKakeFl.Cash Then
 
                 strErrMsg = "税処理区分が支払時一括の場合、現掛区分に現金は設定できません"
                 Me.ActiveControl = cboGenkakeFl

@@ -326,7 +326,7 @@ Partial Public Class FRM_M42_001
                 Exit Try
             End If
 
-            If MDL_M42_Main.m_clsSirsk.m_Com01.BeginTrans <> 0 Then
+            If MDL_M42_Main.m_clsSirsk.DataAccess.BeginTrans <> 0 Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Try
             End If
@@ -354,7 +354,7 @@ Partial Public Class FRM_M42_001
                 End Select
             Next
 
-            MDL_M42_Main.m_clsSirsk.m_Com01.Commit()
+            MDL_M42_Main.m_clsSirsk.DataAccess.Commit()
             ' Clearing the flag right after Commit keeps Finally from rolling back a committed
             ' transaction. If Commit itself throws, the flag is still set and the rollback runs.
             bBeginTran = False
@@ -369,7 +369,7 @@ Partial Public Class FRM_M42_001
             ' The result is still -255 on every early exit and exception, which is what triggers
             ' the rollback.
             If SirskWriteList <> 0 And bBeginTran = True Then
-                MDL_M42_Main.m_clsSirsk.m_Com01.RollBack()
+                MDL_M42_Main.m_clsSirsk.DataAccess.RollBack()
                 bBeginTran = False
             End If
         End Try
@@ -409,7 +409,7 @@ Partial Public Class FRM_M42_001
         txtCd.TabStop = True
 
         cboSiyoKbn.SelectedIndex = MstDef.GetValListIdx _
-                                              (MDL_M42_Main.m_listSiyoKbn, FKDef.genmSiyoKbn.Siyou)
+                                              (MDL_M42_Main.m_listSiyoKbn, FKDef.genmSiyoKbn.SiyoOn)
 
         ' When the setting is not LoginJigyou, cboJigyou's selection is not set here.
         If FK01.gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
@@ -436,13 +436,13 @@ Partial Public Class FRM_M42_001
         radSimeTuki_CheckedChanged(radSimeTuki, Nothing)
 
         cboKakouPrnFl.SelectedIndex = MstDef.GetValListIdx _
-                                              (MDL_M42_Main.m_listKakouPrnFl, FKDef.genmKakouPrnFl.Use)
+                                              (MDL_M42_Main.m_listKakouPrnFl, FKDef.genmKakouPrnFl.Common)
 
         cboChuPrnFl.SelectedIndex = MstDef.GetValListIdx _
-                                              (MDL_M42_Main.m_listChuPrnFl, FKDef.genmChuPrnFL.Use)
+                                              (MDL_M42_Main.m_listChuPrnFl, FKDef.genmChuPrnFL.Common)
 
         cboTkaSyurui.SelectedIndex = MstDef.GetValListIdx _
-                                              (MDL_M42_Main.m_listTkaSyurui, FKDef.genmSirskTkaSyurui.Heikin)
+                                              (MDL_M42_Main.m_listTkaSyurui, FKDef.genmSirskTkaSyurui.HyojunSir)
         txtTkaKakeRate.Value = 100
         lblKozaNm.Text = ""
         lblSousaiTokskRm.Text = ""
@@ -461,8 +461,8 @@ Partial Public Class FRM_M42_001
 
         chkFbFl.Checked = False
         txtFbTesuryo.ReadOnly = True
-        FK04.FK04_GetComboSelectIndex(cboFbTakoFl, FKDef.genmFbTakoFl.Tesuryou, True, 0, 0)
-        FK04.FK04_GetComboSelectIndex(cboFbKozaSyu, FKDef.genmKozaSyu.Futsu, True, 0, 0)
+        FK04.FK04_GetComboSelectIndex(cboFbTakoFl, FKDef.genmFbTakoFl.Tako, True, 0, 0)
+        FK04.FK04_GetComboSelectIndex(cboFbKozaSyu, FKDef.genmKozaSyu.Futu, True, 0, 0)
         cboTesuuryoFl_SelectedIndexChanged(Nothing, Nothing)
 
         lblMntYmd.Text = ""

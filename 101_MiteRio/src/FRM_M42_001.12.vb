@@ -656,7 +656,7 @@ Partial Public Class FRM_M42_001
                 FK01_FncToTopGamenEx(Me.Handle, strErrInfo)
 
             Else
-                If m_curTaisyo = MyTaisyo.Itiran Then
+                If m_curTaisyo = enmTaisyo.Itiran Then
                     ShowItiranPanel()
                 Else
                     ShowKobetuPanel("")

@@ -348,7 +348,7 @@ Partial Public Class FRM_M42_001
 
             If PI_SpdRowNo = -1 Then
                 With clsSirsk.OyaData
-                    If .SIME_TYPE = FKDef.genmSimeType.Tuki_Reki Then
+                    If .SIME_TYPE = FKDef.genmSimeType.Tuki Then
                         ' Checking a radio raises CheckedChanged, which rebuilds the three day
                         ' lists and clears the collection codes. The day texts and codes below
                         ' must therefore be assigned after this block, or they would be wiped. If
@@ -376,27 +376,27 @@ Partial Public Class FRM_M42_001
                 ' day and code cells are written exactly as read, with no list rebuild.
                 Dim sheet As SheetView = spdMaster.ActiveSheet
                 With clsSirsk.OyaData
-                    sheet.Cells(PI_SpdRowNo, CT.SIME_TYPE).Value = .SIME_TYPE
-                    sheet.Cells(PI_SpdRowNo, CT.KAISYU_CD_TUDO).Value = .KAISYU_CD_TUDO
-                    sheet.Cells(PI_SpdRowNo, CT.KAISYU_NM_TUDO).Text = .KAISYU_NM_TUDO
-                    sheet.Cells(PI_SpdRowNo, CT.SIME_YMD1).Value = .SIME_YMD1
-                    sheet.Cells(PI_SpdRowNo, CT.KAISYU_CD1).Text = .KAISYU_CD1
-                    sheet.Cells(PI_SpdRowNo, CT.KAISYU_NM1).Text = .KAISYU_NM1
-                    sheet.Cells(PI_SpdRowNo, CT.SIME_YMD2).Value = .SIME_YMD2
-                    sheet.Cells(PI_SpdRowNo, CT.KAISYU_CD2).Text = .KAISYU_CD2
-                    sheet.Cells(PI_SpdRowNo, CT.KAISYU_NM2).Text = .KAISYU_NM2
-                    sheet.Cells(PI_SpdRowNo, CT.SIME_YMD3).Value = .SIME_YMD3
-                    sheet.Cells(PI_SpdRowNo, CT.KAISYU_CD3).Text = .KAISYU_CD3
-                    sheet.Cells(PI_SpdRowNo, CT.KAISYU_NM3).Text = .KAISYU_NM3
+                    sheet.Cells(PI_SpdRowNo, enmCol.SimeType).Value = .SIME_TYPE
+                    sheet.Cells(PI_SpdRowNo, enmCol.KaisyuCdTudo).Value = .KAISYU_CD_TUDO
+                    sheet.Cells(PI_SpdRowNo, enmCol.KaisyuNmTudo).Text = .KAISYU_NM_TUDO
+                    sheet.Cells(PI_SpdRowNo, enmCol.SimeYmd1).Value = .SIME_YMD1
+                    sheet.Cells(PI_SpdRowNo, enmCol.KaisyuCd1).Text = .KAISYU_CD1
+                    sheet.Cells(PI_SpdRowNo, enmCol.KaisyuNm1).Text = .KAISYU_NM1
+                    sheet.Cells(PI_SpdRowNo, enmCol.SimeYmd2).Value = .SIME_YMD2
+                    sheet.Cells(PI_SpdRowNo, enmCol.KaisyuCd2).Text = .KAISYU_CD2
+                    sheet.Cells(PI_SpdRowNo, enmCol.KaisyuNm2).Text = .KAISYU_NM2
+                    sheet.Cells(PI_SpdRowNo, enmCol.SimeYmd3).Value = .SIME_YMD3
+                    sheet.Cells(PI_SpdRowNo, enmCol.KaisyuCd3).Text = .KAISYU_CD3
+                    sheet.Cells(PI_SpdRowNo, enmCol.KaisyuNm3).Text = .KAISYU_NM3
                     '仕入先区分
-                    sheet.Cells(PI_SpdRowNo, CT.SIRSK_SYUBETU).Value = .SIRSK_SYUBETU
+                    sheet.Cells(PI_SpdRowNo, enmCol.SirskSyubetu).Value = .SIRSK_SYUBETU
                     ' Display names are looked up from the same lists that fill the combos, so the
                     ' cell shows the name that matches the stored value.
-                    sheet.Cells(PI_SpdRowNo, CT.SIRSK_SYUBETU_NM).Text = MstDef.GetValListNm(m_listSirskSyubetu, .SIRSK_SYUBETU)
+                    sheet.Cells(PI_SpdRowNo, enmCol.SirskSyubetuNm).Text = MstDef.GetValListNm(m_listSirskSyubetu, .SIRSK_SYUBETU)
                     '口座種類（FB情報タブ）
-                    sheet.Cells(PI_SpdRowNo, CT.FB_KOZA_SYU).Value = .FB_KOZA_SYU
+                    sheet.Cells(PI_SpdRowNo, enmCol.FbKozaSyu).Value = .FB_KOZA_SYU
                     ' The account type is copied only for grid rows, not in the form branch.
-                    sheet.Cells(PI_SpdRowNo, CT.FB_KOZA_SYU_NM).Text = MstDef.GetValListNm(m_listFbKozaSyu, .FB_KOZA_SYU)
+                    sheet.Cells(PI_SpdRowNo, enmCol.FbKozaSyuNm).Text = MstDef.GetValListNm(m_listFbKozaSyu, .FB_KOZA_SYU)
                 End With
             End If
 

@@ -461,7 +461,7 @@ Partial Public Class FRM_M42_001
                         ' A negative row means no cell is being edited, so focus goes to the code
                         ' column of the first row.
                         If m_curRow < 0 Then
-                            Call Me.ShowEditor(0, enmCol.col_Cd)
+                            Call Me.ShowEditor(0, enmCol.Cd)
                         Else
                             Call Me.ShowEditor(m_curRow, m_curCol)
                         End If

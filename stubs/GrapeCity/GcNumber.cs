@@ -121,6 +121,8 @@ namespace GrapeCity.Win.Editors
     {
         /// <summary>The text as shown when the editor does not have the focus.</summary>
         public virtual string DisplayText { get { return DisplayedText; } }
+        public HighlightText HighlightText { get; set; }
+        public char PromptChar { get; set; }
 
         protected override bool UsesBaseMaxLength { get { return false; } }
 

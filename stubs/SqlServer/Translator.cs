@@ -342,7 +342,13 @@ public sealed class Translator
             var last = blocks[^1];
             int ob = FindTop(last, 0, "ORDER");
             bool lastHasTop = last.Count > 2 && last[0].Is("SELECT") && (last[1].Is("TOP") || last.Count > 3 && last[2].Is("TOP"));
-            if (ob >= 0 && !lastHasTop) { orderTail = last.GetRange(ob, last.Count - ob); last.RemoveRange(ob, last.Count - ob); }
+            if (ob >= 0 && !lastHasTop)
+            {
+                orderTail = last.GetRange(ob, last.Count - ob); last.RemoveRange(ob, last.Count - ob);
+                // SQL Server lets the ORDER BY of a UNION name a column as alias.column; PostgreSQL knows only the result columns
+                for (int k = orderTail.Count - 3; k >= 0; k--)
+                    if (orderTail[k].IsName && orderTail[k + 1].IsOp(".") && orderTail[k + 2].IsName && (k == 0 || !orderTail[k - 1].IsOp("."))) orderTail.RemoveRange(k, 2);
+            }
             HarmonizeUnion(blocks);
         }
         var outp = new List<Node>();

@@ -1,7 +1,7 @@
 Imports Xunit
 
 ''' <summary>
-''' LZ61 生産明細表: 既定条件(伝票No別明細表４行形式)での生産データ読み込み(CellDefinitions、画面と同じ呼び方)
+''' LZ61 生産明細表: 既定条件(伝票No別明細表４行形式)での生産データ読み込み(LZ61 の CellDefinitions、画面と同じ呼び方)
 ''' </summary>
 Public Class LZ61Tests
     Implements IDisposable
@@ -32,18 +32,29 @@ Public Class LZ61Tests
         Cleanup()
     End Sub
 
+    ''' <summary>LZ61 の CellDefinitions を呼ぶ(同じ名前のモジュールが LU01 にもあるので名前で引く)。ByRef の引数は PI_Args に返る</summary>
+    Private Shared Function Cell(ByVal PI_Name As String, ByVal PI_Args() As Object) As Integer
+        Return CInt(Type.GetType("MiteRio.CellDefinitions, FkHb_LZ61", True).GetMethod(PI_Name).Invoke(Nothing, PI_Args))
+    End Function
+
+    Private Shared Function NewJoken() As Object
+        Return Activator.CreateInstance(Type.GetType("MiteRio.CellDefinitions+Joken, FkHb_LZ61", True))
+    End Function
+
     Private Function Load(ByVal PI_Mi As Boolean, ByVal PI_Start As Boolean, ByVal PI_Finish As Boolean) As String()
-        Dim j As CellDefinitions.Joken = Nothing
-        Dim msg As String = ""
-        Assert.True(CellDefinitions.SetDefaultJoken(j, MDL_LZ61_Main.C_DEFAULT_JOKEN_DEN_4, msg) = 0, msg)
+        Dim a() As Object = {NewJoken(), MDL_LZ61_Main.C_DEFAULT_JOKEN_DEN_4, ""}
+        Assert.True(Cell("SetDefaultJoken", a) = 0, CStr(a(2)))
+        Dim j As Object = a(0)
         j.JigyouCd = ""
         j.DenYmdFr = "20980201"
         j.DenYmdTo = "20980228"
         j.PrdState_Mi = PI_Mi
         j.PrdState_Start = PI_Start
         j.PrdState_Finish = PI_Finish
-        Dim ds As New DataSet
-        Assert.True(CellDefinitions.GetData(j, ds, msg) = 0, msg)
+        Dim b() As Object = {j, New DataSet, ""}
+        Assert.True(Cell("GetData", b) = 0, CStr(b(2)))
+        j = b(0)
+        Dim ds As DataSet = CType(b(1), DataSet)
         Assert.Equal("DEN_NO", j.ColNm_Key(1))
         Return ds.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) CInt(r("DATA_NO")) & "-" & CInt(r("LINE_NO")) & ":" & CStr(r("PRD_STATE_NM"))).ToArray()
     End Function
@@ -63,9 +74,9 @@ Public Class LZ61Tests
 
     <Fact>
     Public Sub An_unknown_report_name_is_refused()
-        Dim j As CellDefinitions.Joken = Nothing
+        Dim j As Object = NewJoken()
         Dim msg As String = ""
-        Assert.Equal(-255, CellDefinitions.SetDefaultJoken(j, "存在しない帳票", msg))
+        Assert.Equal(-255, Cell("SetDefaultJoken", {j, "存在しない帳票", msg}))
     End Sub
 
 End Class

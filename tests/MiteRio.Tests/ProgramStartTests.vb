@@ -8,6 +8,10 @@ Public Class ProgramStartTests
 
     <Theory>
     <InlineData("M66")>
+    <InlineData("LU01")>
+    <InlineData("LS01")>
+    <InlineData("M42")>
+    <InlineData("M32")>
     <InlineData("LS03")>
     <InlineData("M52")>
     <InlineData("F10")>

@@ -1,0 +1,73 @@
+Imports Xunit
+
+''' <summary>
+''' LS01 発注明細表: 発注データの明細・合計の取得(MDL_LS01_001、画面と同じ呼び方)
+''' </summary>
+Public Class LS01Tests
+    Implements IDisposable
+
+    Public Sub New()
+        ProgramRunner.InitFK01()
+        Cleanup()
+        FK01.gcnnMain.RunSql("INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_NM1, SIRSK_RM) VALUES ('0001', 'LS01SIR', N'発注テスト仕入先', N'発注テスト')")
+        FK01.gcnnMain.RunSql("INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_NM, DENKU_RM, DEN_BNR_CD) VALUES ('0001', 'L1X', N'発注テスト', N'発注テスト', '3')")
+        FK01.gcnnMain.RunSql("INSERT INTO D21_HTU_HD (KAISYA_CD, HDATA_NO, HTU_NO, DEN_YMD, SIRSK_CD, SIRSK_NM1) VALUES " &
+                             "('0001', 98201, '98201', '19990105', 'LS01SIR', N'発注テスト仕入先'), ('0001', 98202, '98202', '19990106', 'LS01SIR', N'発注テスト仕入先')")
+        FK01.gcnnMain.RunSql("INSERT INTO D22_HTU_BD (KAISYA_CD, HDATA_NO, HTU_NO, HMEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, HIN_NM1, SUR, INSU, TANKA, KIN) VALUES " &
+                             "('0001', 98201, '98201', 1, 1, 'L1X', 'LS01HIN', N'テスト品', 10, 10, 100, 1000), " &
+                             "('0001', 98202, '98202', 1, 1, 'L1X', 'LS01HIN', N'テスト品', 5, 5, 200, 1000)")
+    End Sub
+
+    Private Sub Cleanup()
+        FK01.gcnnMain.RunSql("DELETE FROM D22_HTU_BD WHERE KAISYA_CD = '0001' AND HDATA_NO IN (98201, 98202)")
+        FK01.gcnnMain.RunSql("DELETE FROM D21_HTU_HD WHERE KAISYA_CD = '0001' AND HDATA_NO IN (98201, 98202)")
+        FK01.gcnnMain.RunSql("DELETE FROM C06_DENKU WHERE KAISYA_CD = '0001' AND DENKU_CD = 'L1X'")
+        FK01.gcnnMain.RunSql("DELETE FROM M42_SIRSK WHERE KAISYA_CD = '0001' AND SIRSK_CD = 'LS01SIR'")
+        FK01.gcnnMain.RunSql("DELETE FROM WLS01_HATTYU_NYUUKA WHERE KAISYA_CD = '0001' AND TANID = '" & ProgramRunner.C_TANMATU & "'")
+    End Sub
+
+    Private ReadOnly m_owner As New Form
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If MDL_LS01_Main.m_frmSyori IsNot Nothing Then
+            MDL_LS01_Main.m_frmSyori.Close()
+            MDL_LS01_Main.m_frmSyori = Nothing
+        End If
+        m_owner.Dispose()
+        Cleanup()
+    End Sub
+
+    ''' <summary>画面の条件選択と同じく既定条件を組み、発注日で今回のデータに絞る</summary>
+    Private Sub SetJoken(ByVal PI_JokenNm As String)
+        Dim msg As String = ""
+        Assert.True(MDL_LS01_001.SetDefaultJoken(PI_JokenNm, msg) = 0, msg)
+        MDL_LS01_Main.m_curJoken.DenYmdFr = "19990101"
+        MDL_LS01_Main.m_curJoken.DenYmdTo = "19990131"
+        '処理中フォーム(画面の検索と同じく、集計中の進捗表示に使う)
+        MDL_LS01_Main.m_frmSyori = New FRM_COM09_001(m_owner, True, {"データ取得中", "データ表示中"})
+    End Sub
+
+    <Fact>
+    Public Sub GetData_lists_the_order_lines_of_the_period()
+        SetJoken("仕入先別発注明細表(１行形式)")
+        Dim ds As New DataSet, msg As String = ""
+        Assert.True(MDL_LS01_001.GetData(MDL_LS01_Main.m_curJoken, ds, msg) = 0, msg)
+        Assert.Equal(2, ds.Tables(0).Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub GetGokeiData_totals_the_order_lines()
+        SetJoken("発注合計表")
+        Dim ds As New DataSet, msg As String = ""
+        Assert.True(MDL_LS01_001.GetGokeiData(MDL_LS01_Main.m_curJoken, ds, msg) = 0, msg)
+        '仕入先1件の行と、その計・総合計の行
+        Assert.Equal(3, ds.Tables(0).Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub SetDefaultJoken_refuses_an_unknown_name()
+        Dim msg As String = ""
+        Assert.True(MDL_LS01_001.SetDefaultJoken("LS01存在しない条件", msg) < 0)
+    End Sub
+
+End Class
