@@ -75,7 +75,7 @@ Public Class FRM_F03_001
     End Enum
     Private Structure typTorikomiResult
         Dim Result As enmTorikomiResult
-        Dim SyoriCnt As MDL_C22_Main.gtypSyoriCnt
+        Dim SyoriCnt As MDL_F03_Main.gtypSyoriCnt
         Dim ErrMsg As String
         Dim FocusCtl As Control
         Public Sub Initialize()

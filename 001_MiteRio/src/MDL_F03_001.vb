@@ -35,7 +35,7 @@ Module MDL_F03_001
     Private m_BdTotal As typBdTotal
 
     ''' <summary>処理件数</summary>
-    Private m_SyoriCnt As MDL_C22_Main.gtypSyoriCnt
+    Private m_SyoriCnt As MDL_F03_Main.gtypSyoriCnt
 
 #End Region
 
@@ -73,7 +73,7 @@ Module MDL_F03_001
     ''' 予期せぬエラー=-50,-100,-150,-255
     ''' </returns>
     ''' <remarks></remarks>
-    Public Function DataImport(ByVal PI_OwnerForm As Form, ByVal PI_FullPath As String, ByVal PI_ErrLogFullPath As String, ByVal PI_JikkouLogFullPath As String, ByRef PO_SyoriCnt As MDL_C22_Main.gtypSyoriCnt, ByRef PO_ErrMsg As String, ByRef PO_SaiWrnMsg As String) As Int32
+    Public Function DataImport(ByVal PI_OwnerForm As Form, ByVal PI_FullPath As String, ByVal PI_ErrLogFullPath As String, ByVal PI_JikkouLogFullPath As String, ByRef PO_SyoriCnt As MDL_F03_Main.gtypSyoriCnt, ByRef PO_ErrMsg As String, ByRef PO_SaiWrnMsg As String) As Int32
         Const THIS_METHOD_NAME As String = "DataImport"
         DataImport = C_ERR
 
@@ -458,7 +458,7 @@ Module MDL_F03_001
                 Select Case HinLOT_Fl
                     Case -1
                         AddToImpErrLst(intRowCnt + 1, "商品コードﾞ「" & datImp.HIN_CD & "」のLOT区分の情報が取得できませんでした")
-                    Case genmLotFl.NOLOT
+                    Case genmLotFl.Normal
                         ' For products without lot management, any lot number in the file is
                         ' discarded.
                         datImp.LOT_NO = ""
@@ -771,7 +771,7 @@ Module MDL_F03_001
                 datSouko.Initialize()
                 datSouko.SOUKO_CD = PI_SoukoCd.Trim
                 ' Warehouses are fetched regardless of their usage flag.
-                HasErr = MDL_C22_Main.g_clsSouko.GetOneSouko(datSouko.SOUKO_CD, datSouko.SoukoMst, PO_ErrMsg, MstDef.defFindSiyoKbn.All)
+                HasErr = MDL_F03_Main.g_clsSouko.GetOneSouko(datSouko.SOUKO_CD, datSouko.SoukoMst, PO_ErrMsg, MstDef.defFindSiyoKbn.All)
                 Select Case HasErr
                     Case C_OK
                     Case 15 'データなし
@@ -840,7 +840,7 @@ Module MDL_F03_001
                 datHin.Initialize()
                 datHin.HIN_CD = PI_HinCd.Trim
                 '有効のみ取得から全件取得へ
-                HasErr = MDL_C22_Main.g_clsHin.GetOneHin(datHin.HIN_CD, datHin.HinMst, PO_ErrMsg, MstDef.defFindSiyoKbn.All)
+                HasErr = MDL_F03_Main.g_clsHin.GetOneHin(datHin.HIN_CD, datHin.HinMst, PO_ErrMsg, MstDef.defFindSiyoKbn.All)
                 Select Case HasErr
 
                     Case C_OK

@@ -3,7 +3,7 @@ using System.Data;
 using System.Windows.Forms;
 using Microsoft.VisualBasic;
 using Microsoft.VisualBasic.CompilerServices;
-using SpdComm2;
+using static MiteRio.SpdComm2;
 using static MiteRio.FK01;
 
 namespace MiteRio

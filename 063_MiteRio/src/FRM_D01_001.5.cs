@@ -39,30 +39,6 @@ namespace MiteRio
 
         internal virtual Ctl_ColorCheck chkSokuden_Mit { get; set; }
 
-        private const string C_GAMEN_NAME = "見積入力";
-        private SpdComm2.gtypSpdInfo m_SpdInfo;
-        private int m_curRow;
-        private int m_curCol;
-        private System.Windows.Forms.Control m_curEditor;
-        private MyMode m_Mode;
-        private bool m_bCopyAddExMode;
-        private typKengen m_Kengen;
-        private typGamenKyoka m_GamenKyoka;
-        private typTarget m_Target;
-        private bool m_IsSkip_MitState;
-        private int m_nKyokaKbn_MitLst;
-        private CLS_D01_Mit m_clsMit;
-        private CLS_D01_Mit.gtypMitHd m_MitOld;
-        private CLS_D01_Mit.gtypMitHd m_MitNew;
-        private CLS_M32_Toksk.gtypToksk m_Toksk;
-        private MDL_FK14.gtypFK14Kazei[] m_KazeiAll;
-        private typSaiban m_Saiban;
-        private typPreVal m_PreVal;
-        private typBdTotal m_BdTotal;
-        private System.Collections.Generic.List<CLS_D01_Mit.gtypMitBd> m_TaxLineOldData;
-        private System.Collections.Generic.List<typSyukkaByJMeiSeq> m_SyukkaByJMeiSeq;
-        private typKjnDate m_KjnDate;
-        private FK08.gtypFK08UriTnkArg m_FK08UriTnkArg;
 
         private void HensuuClear_On_DataInput()
         {
@@ -612,8 +588,8 @@ namespace MiteRio
                         // 得意先の即納設定が即納または、機能設定で見積即納利用可能
                         if ((m_Toksk.SOKUDEN_FL == FKDef.genmSokudenFl.Sokuden) || (FK01.gkinoMIT_USE_SOKUDEN == true))
                         {
-                            // The box is never offered once the quote is in the received state.
-                            if (m_Target.MIT_STATE != FKDef.genmMitState.Uketori)
+                            // The box is never offered once the quote is lost (失注).
+                            if (m_Target.MIT_STATE != FKDef.genmMitState.Sittyu)
                             {
                                 // 見積または仮見積
                                 if (FK01.FK01_Kengen_CanUse(this.m_nKyokaKbn_MitLst) == true)
@@ -665,12 +641,12 @@ namespace MiteRio
         /// <param name="PI_MitState"></param>
         private void SetRadMitState(FKDef.genmMitState PI_MitState)
         {
-            // Any state other than received or provisional is shown as a normal quote.
+            // Any state other than lost or provisional is shown as a normal quote.
             switch (PI_MitState)
             {
-                case FKDef.genmMitState.Uketori:
+                case FKDef.genmMitState.Sittyu:
                     {
-                        // 受取
+                        // 失注
                         this.radMitState_Sit.Checked = true;
                         break;
                     }

@@ -188,8 +188,8 @@ namespace MiteRio
 
                 // 更新前チェック
                 // 伝票発行済みのデータが失注に変更された
-                if (m_MitOld.DENHA_FL == 1 && m_MitOld.MIT_STATE != CLS_D01_Mit.enmMiStat.Soshitu &&
-                    m_Target.MIT_STATE == CLS_D01_Mit.enmMiStat.Soshitu)
+                if (m_MitOld.DENHA_FL == 1 && m_MitOld.MIT_STATE != FKDef.genmMitState.Sittyu &&
+                    m_Target.MIT_STATE == FKDef.genmMitState.Sittyu)
                 {
                     strMsg2 += "伝票発行済みのデータを失注に変更しようとしています。\r\n";
                 }
@@ -273,7 +273,7 @@ namespace MiteRio
 
                 // 削除前チェック
                 // 見積書発行済みのデータが削除される
-                if (m_MitOld.DENHA_FL == 1 && m_MitOld.MIT_STATE != CLS_D01_Mit.enmMiStat.Soshitu)
+                if (m_MitOld.DENHA_FL == 1 && m_MitOld.MIT_STATE != FKDef.genmMitState.Sittyu)
                 {
                     strMsg2 += "見積書発行済みですので、通常は削除すべきではありません。\r\n";
                 }
@@ -370,7 +370,7 @@ namespace MiteRio
                     withBlock.NOUNYU_KIGEN = txtNounyuKigenNm.Text;
                     withBlock.YUKO_KIGEN = txtYukoKigenNm.Text;
                     withBlock.MEMO = m_Target.MEMO;
-                    if (m_Target.MIT_STATE == CLS_D01_Mit.enmMiStat.Soshitu)
+                    if (m_Target.MIT_STATE == FKDef.genmMitState.Sittyu)
                     {
                         withBlock.DENHA_FL = 1;
                     }

@@ -1,4 +1,3 @@
-using CommonLibrary;
 using FarPoint.Win;
 using FarPoint.Win.Spread;
 using FarPoint.Win.Spread.CellType;

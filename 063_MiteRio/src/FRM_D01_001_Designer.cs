@@ -5,7 +5,6 @@ using Microsoft.VisualBasic;
 
 namespace MiteRio
 {
-    [Microsoft.VisualBasic.CompilerServices.DesignerGenerated()]
     public partial class FRM_D01_001 : FRM_COM01_001
     {
         #region Windows フォーム デザイナで生成されたコード 

@@ -289,7 +289,7 @@ Partial Public Class OrderInputForm
 
         Dim lstJyuHd As New List(Of OrderClass.OrderHeader)
 
-        Dim typMit As QuotationRepository.MitHeader
+        Dim typMit As CLS_D01_Mit.gtypMitHd
 
         typMit = Nothing
 

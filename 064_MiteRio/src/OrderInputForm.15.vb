@@ -148,7 +148,7 @@ Partial Public Class OrderInputForm
     '          : In/Out PIO_PrmData：受注データ
     '戻り値    : 0:正常終了, -255:エラー
     '=========================================================================================
-    Private Function MakeJyuData_From_MitData(ByRef PI_MitData As QuotationRepository.MitHeader, ByRef PO_JyuData As OrderClass.OrderHeader, ByRef PO_ErrMsg As String) As Integer
+    Private Function MakeJyuData_From_MitData(ByRef PI_MitData As CLS_D01_Mit.gtypMitHd, ByRef PO_JyuData As OrderClass.OrderHeader, ByRef PO_ErrMsg As String) As Integer
 
         Const subNmMakeJyuData_From_MitData = "受注データ編集処理（受注データ新規作成）"
 

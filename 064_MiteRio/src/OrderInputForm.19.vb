@@ -152,7 +152,7 @@ Partial Public Class OrderInputForm
     '* [戻値]     0：正常
     '*         -255：エラー
     '********************************************************************************
-    Private Function ShowSansyoForMitNo(ByVal PI_DataLst As List(Of QuotationRepository.MitHeader), _
+    Private Function ShowSansyoForMitNo(ByVal PI_DataLst As List(Of CLS_D01_Mit.gtypMitHd), _
                                         ByRef PO_SelIdx As Integer _
                                         ) As Integer
 

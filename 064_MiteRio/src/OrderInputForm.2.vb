@@ -461,7 +461,7 @@ Partial Public Class OrderInputForm
     Private Sub txtMitNo_Validating(ByVal sender As Object, ByVal e As CancelEventArgs) Handles txtMitNo.Validating
         Dim sMsg As String = ""
         Dim nRet As Integer
-        Dim lst As New List(Of QuotationRepository.MitHeader)
+        Dim lst As New List(Of CLS_D01_Mit.gtypMitHd)
 
         If txtMitNo.Modified Then
             ' Only AddNew looks the quotation up. In other modes the flag is reset and the text is

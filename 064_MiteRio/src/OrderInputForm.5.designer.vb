@@ -72,7 +72,7 @@ Partial Class OrderInputForm
                 .Edit = SystemFlags.FK01_Kengen_CanEdit(-1)
                 .Delete = SystemFlags.FK01_Kengen_CanDelete(-1)
             End With
-            _quoteData = New QuotationRepository(SystemFlags.gcnnMain)
+            _quoteData = New CLS_D01_Mit(SystemFlags.gcnnMain)
             _orderData = New OrderClass(SystemFlags.gcnnMain)
             m_clsToksk = New CLS_M32_Toksk(SystemFlags.gcnnMain)
             titleMenu.Visible = True

@@ -103,7 +103,7 @@ Partial Public Class OrderInputForm
     Private _orderData As OrderClass
 
     ''' <summary>見積データクラスを保持する</summary>
-    Private _quoteData As QuotationRepository
+    Private _quoteData As CLS_D01_Mit
 
     ''' <summary>得意先情報クラスを保持する</summary>
     Private m_clsToksk As CLS_M32_Toksk

@@ -1,15 +1,15 @@
 ''' <summary>
-''' 見積データクラス
+''' 見積伝票DBクラス（D01_MIT_HD 見積H / D02_MIT_BD 見積B）
+''' 呼出元：FRM_D01_001（見積入力）、MDL_C22_001 / MDL_C22_002 / FRM_C22_001（伝票データインポート）、VoucherDeleter（C30）
 ''' </summary>
-''' <remarks></remarks>
-Public Class QuotationRepository
+Public Class CLS_D01_Mit
     Private Const C_CLASS_NAME As String = "CLS_D01_Mit"
     '-----------------------------------------------------------------------
     '機能      :クラスイニシャライズ 
     '-----------------------------------------------------------------------
-    '引数      :DbAccess クラス
+    '引数      :Com01 クラス
     '-----------------------------------------------------------------------
-    Public Sub New(ByRef PI_Com01 As DbAccess)
+    Public Sub New(ByRef PI_Com01 As Com01)
         If PI_Com01 Is Nothing Then
             Throw New Exception(C_CLASS_NAME & "初期化エラー  PI_Com01がNothingです")
         End If
@@ -20,7 +20,7 @@ Public Class QuotationRepository
 
         Return
     End Sub
-    Private m_Com01 As DbAccess
+    Private m_Com01 As Com01
     Public m_Joken As gtypSearch
     '-----------------------------------------------------------------------------------
     ' データNo指定で見積データを読み込む（見積ヘッダー、ボディ）
@@ -34,7 +34,7 @@ Public Class QuotationRepository
     ' 　　　　　-1以下=エラー
     '-----------------------------------------------------------------------------------
     Public Function GetOneDenpyo(ByVal PI_DataNo As Integer, _
-                                  ByRef PO_Struct As MitHeader, _
+                                  ByRef PO_Struct As gtypMitHd, _
                                   ByRef PO_ErrMsg As String, _
                                   Optional ByVal PI_GetHdOnly As Boolean = False) As Integer
 
@@ -116,7 +116,7 @@ PROC_EXIT:
     '　　　　　　15=対象データ無し
     '　　　　　　-1以下=エラー
     '-----------------------------------------------------------------------------------
-    Public Function GetDenpyoLst(ByRef PO_DataList As List(Of MitHeader), _
+    Public Function GetDenpyoLst(ByRef PO_DataList As List(Of gtypMitHd), _
                                  ByRef PO_ErrMsg As String, _
                                  Optional ByVal PI_GetHdOnly As Boolean = False) As Integer
 
@@ -124,7 +124,7 @@ PROC_EXIT:
         Dim com01err As Com01Def.Com01Err
         Dim strSQL As String
         Dim ds As DataSet = Nothing
-        Dim strctBuf As New MitHeader
+        Dim strctBuf As New gtypMitHd
 
         Try
             PO_ErrMsg = ""
@@ -500,7 +500,7 @@ PROC_EXIT:
     '　　　　　PO_Struct    : 構造体(ByRef)
     '-----------------------------------------------------------------------------------
     Private Sub SetToStructHd(ByRef PI_dr As DataRow, _
-                              ByRef PO_Struct As MitHeader)
+                              ByRef PO_Struct As gtypMitHd)
 
         PO_Struct.Initialize()
 
@@ -573,9 +573,9 @@ PROC_EXIT:
     '　　　　　PO_Struct    : 構造体(ByRef)
     '-----------------------------------------------------------------------------------
     Private Sub SetToStructBd(ByRef PI_dr As DataRow, _
-                              ByRef PO_Struct As MitHeader)
+                              ByRef PO_Struct As gtypMitHd)
 
-        Dim strctBuf As New MitBody
+        Dim strctBuf As New gtypMitBd
         strctBuf.Initialize()
 
         '見積取得
@@ -653,7 +653,7 @@ PROC_EXIT:
             strctBuf.Hin_SUR_ZAI_TNK = CDec(.Item("Hin_SUR_ZAI_TNK"))
             strctBuf.Hin_JUR_ZAI_TNK = CDec(.Item("Hin_JUR_ZAI_TNK"))
             strctBuf.Hin_LEAD_TIME = CInt(.Item("Hin_LEAD_TIME"))
-            strctBuf.Hin_ZAIKO_YOUHI = CType(.Item("Hin_ZAIKO_YOUHI"), StockRequirementFlag)
+            strctBuf.Hin_ZAIKO_YOUHI = CType(.Item("Hin_ZAIKO_YOUHI"), genmZaikoYouhi)
             strctBuf.Hin_GENKA_HOU = CType(.Item("Hin_GENKA_HOU"), genmGenkaHou)
             strctBuf.Hin_SUR_KANRI_KBN = CType(.Item("Hin_SUR_KANRI_KBN"), genmSurKanriKbn)
             strctBuf.Hin_KNG_HSU_FL = CType(.Item("Hin_KNG_HSU_FL"), genmKngHsuFl)
@@ -681,7 +681,7 @@ PROC_EXIT:
     '　　　　　　-150=更新処理時、他AP削除のためデータ無し
     ' 　　　　　-1以下=エラー
     '-----------------------------------------------------------------------------------
-    Public Function WriteFromList(ByRef PI_HdList As List(Of MitHeader), _
+    Public Function WriteFromList(ByRef PI_HdList As List(Of gtypMitHd), _
                                   ByVal PI_MntYmd As String, _
                                   ByVal PI_CanCommit As Boolean, _
                                   ByRef PO_ErrMsg As String, _
@@ -716,13 +716,13 @@ PROC_EXIT:
 
                     '追加、更新、削除フラグのモードごとに処理を実行
                     Select Case .KousinSiji
-                        Case UpdateKind.Add
+                        Case enmKouSiji.Add
                             intRet = InsertOneDenpyo(PI_HdList.Item(i), PI_MntYmd, False, PO_ErrMsg, PO_SaiWrnMsg)
                             If intRet <> 0 Then
                                 GoTo PROC_EXIT
                             End If
 
-                        Case UpdateKind.Upd
+                        Case enmKouSiji.Upd
                             intRet = UpdateOneDenpyo(PI_HdList.Item(i), PI_MntYmd, False, PO_ErrMsg)
                             If intRet = -150 OrElse intRet = -100 Then
                                 intFC = intRet
@@ -732,7 +732,7 @@ PROC_EXIT:
                                 GoTo PROC_EXIT
                             End If
 
-                        Case UpdateKind.Del
+                        Case enmKouSiji.Del
                             intRet = DeleteOneDenpyo(PI_HdList.Item(i), PI_MntYmd, False, PO_ErrMsg)
                             If intRet = -150 OrElse intRet = -100 Then
                                 intFC = intRet
@@ -784,7 +784,7 @@ PROC_EXIT:
     ' 【戻り値】   0=正常
     ' 　　　　　-1以下=エラー
     '-----------------------------------------------------------------------------------
-    Public Function InsertOneDenpyo(ByRef PI_HdStruct As MitHeader, _
+    Public Function InsertOneDenpyo(ByRef PI_HdStruct As gtypMitHd, _
                                   ByVal PI_MntYmd As String, _
                                   ByVal PI_CanCommit As Boolean, _
                                   ByRef PO_ErrMsg As String, _
@@ -804,25 +804,25 @@ PROC_EXIT:
             '入力可能年月日(受発注)チェック
 
             '受発注入力可能年月日自がNullまたは空白でない場合
-            If Trim(AppConfig.gunyINP_MIN_YMD_JYUHTU) <> "" Then
+            If Trim(FK01.gunyINP_MIN_YMD_JYUHTU) <> "" Then
 
                 '見積伝票日付が入力可能年月日自より小さい場合
-                If AppConfig.gunyINP_MIN_YMD_JYUHTU > PI_HdStruct.DEN_YMD Then
+                If FK01.gunyINP_MIN_YMD_JYUHTU > PI_HdStruct.DEN_YMD Then
 
                     PO_ErrMsg = "伝票日付には、受発注入力可能年月日自(" & _
-                                ToYMDFormat(AppConfig.gunyINP_MIN_YMD_JYUHTU, FORMAT_DATE_TYPE.SLASH_YMD) & _
+                                ToYMDFormat(FK01.gunyINP_MIN_YMD_JYUHTU, FORMAT_DATE_TYPE.SLASH_YMD) & _
                                 ")以降の日付のみ入力可能です。"
                     GoTo PROC_EXIT
                 End If
             End If
 
             '受発注入力可能年月日至がNullまたは空白でない場合
-            If Trim(AppConfig.gunyINP_MAX_YMD_JYUHTU) <> "" Then
+            If Trim(FK01.gunyINP_MAX_YMD_JYUHTU) <> "" Then
 
                 '見積伝票日付が入力可能年月日至より大きい場合
-                If PI_HdStruct.DEN_YMD > AppConfig.gunyINP_MAX_YMD_JYUHTU Then
+                If PI_HdStruct.DEN_YMD > FK01.gunyINP_MAX_YMD_JYUHTU Then
                     PO_ErrMsg = "伝票日付には、受発注入力可能年月日至(" & _
-                        ToYMDFormat(AppConfig.gunyINP_MAX_YMD_JYUHTU, FORMAT_DATE_TYPE.SLASH_YMD) & _
+                        ToYMDFormat(FK01.gunyINP_MAX_YMD_JYUHTU, FORMAT_DATE_TYPE.SLASH_YMD) & _
                         ")以下の日付のみ入力可能です。"
                     GoTo PROC_EXIT
                 End If
@@ -861,7 +861,7 @@ PROC_EXIT:
             For i As Integer = 0 To PI_HdStruct.Bd.Count - 1
                 Select Case PI_HdStruct.Bd.Item(i).KousinSiji
 
-                    Case UpdateKind.Add
+                    Case enmKouSiji.Add
                         '「見積データボディ」挿入
                         intRet = Insert_D02_MIT_BD(PI_HdStruct.KAISYA_CD, PI_HdStruct.MDATA_NO, _
                                                    PI_HdStruct.MIT_NO, PI_HdStruct.Bd.Item(i), _
@@ -958,7 +958,7 @@ PROC_EXIT:
     '　　　　　　-150=更新処理時、他AP削除のためデータ無し
     ' 　　　　　-1以下=エラー
     '-----------------------------------------------------------------------------------
-    Public Function UpdateOneDenpyo(ByRef PI_HdStruct As MitHeader, _
+    Public Function UpdateOneDenpyo(ByRef PI_HdStruct As gtypMitHd, _
                                   ByVal PI_MntYmd As String, _
                                   ByVal PI_CanCommit As Boolean, _
                                   ByRef PO_ErrMsg As String) As Integer
@@ -975,25 +975,25 @@ PROC_EXIT:
             '入力可能年月日(受発注)チェック
 
             '受発注入力可能年月日自がNullまたは空白でない場合
-            If Trim(AppConfig.gunyINP_MIN_YMD_JYUHTU) <> "" Then
+            If Trim(FK01.gunyINP_MIN_YMD_JYUHTU) <> "" Then
 
                 '見積伝票日付が入力可能年月日自より小さい場合
-                If AppConfig.gunyINP_MIN_YMD_JYUHTU > PI_HdStruct.DEN_YMD Then
+                If FK01.gunyINP_MIN_YMD_JYUHTU > PI_HdStruct.DEN_YMD Then
 
                     PO_ErrMsg = "伝票日付には、受発注入力可能年月日自(" & _
-                                ToYMDFormat(AppConfig.gunyINP_MIN_YMD_JYUHTU, FORMAT_DATE_TYPE.SLASH_YMD) & _
+                                ToYMDFormat(FK01.gunyINP_MIN_YMD_JYUHTU, FORMAT_DATE_TYPE.SLASH_YMD) & _
                                 ")以降の日付のみ入力可能です。"
                     GoTo PROC_EXIT
                 End If
             End If
 
             '受発注入力可能年月日至がNullまたは空白でない場合
-            If Trim(AppConfig.gunyINP_MAX_YMD_JYUHTU) <> "" Then
+            If Trim(FK01.gunyINP_MAX_YMD_JYUHTU) <> "" Then
 
                 '見積伝票日付が入力可能年月日至より大きい場合
-                If PI_HdStruct.DEN_YMD > AppConfig.gunyINP_MAX_YMD_JYUHTU Then
+                If PI_HdStruct.DEN_YMD > FK01.gunyINP_MAX_YMD_JYUHTU Then
                     PO_ErrMsg = "伝票日付には、受発注入力可能年月日至(" & _
-                        ToYMDFormat(AppConfig.gunyINP_MAX_YMD_JYUHTU, FORMAT_DATE_TYPE.SLASH_YMD) & _
+                        ToYMDFormat(FK01.gunyINP_MAX_YMD_JYUHTU, FORMAT_DATE_TYPE.SLASH_YMD) & _
                         ")以下の日付のみ入力可能です。"
                     GoTo PROC_EXIT
                 End If
@@ -1038,7 +1038,7 @@ PROC_EXIT:
             '見積データボディー更新（データボディーの数だけ）
             For i As Integer = 0 To PI_HdStruct.Bd.Count - 1
                 Select Case PI_HdStruct.Bd.Item(i).KousinSiji
-                    Case UpdateKind.Add
+                    Case enmKouSiji.Add
                         '「見積データボディ」挿入
                         intRet = Insert_D02_MIT_BD(PI_HdStruct.KAISYA_CD, PI_HdStruct.MDATA_NO, _
                                                    PI_HdStruct.MIT_NO, PI_HdStruct.Bd.Item(i), _
@@ -1047,7 +1047,7 @@ PROC_EXIT:
                             GoTo PROC_EXIT
                         End If
 
-                    Case UpdateKind.Upd
+                    Case enmKouSiji.Upd
                         '「見積データボディ」更新
                         intRet = Update_D02_MIT_BD(PI_HdStruct.KAISYA_CD, PI_HdStruct.MDATA_NO, _
                                                    PI_HdStruct.MIT_NO, PI_HdStruct.Bd.Item(i), _
@@ -1056,7 +1056,7 @@ PROC_EXIT:
                             GoTo PROC_EXIT
                         End If
 
-                    Case UpdateKind.Del
+                    Case enmKouSiji.Del
                         '「見積データボディ」削除
                         intRet = Delete_D02_MIT_BD(PI_HdStruct.KAISYA_CD, PI_HdStruct.MDATA_NO, _
                                                     PO_ErrMsg, PI_HdStruct.Bd.Item(i).MMEI_SEQ)
@@ -1130,7 +1130,7 @@ PROC_EXIT:
     '　　　　　　-150=他AP削除のためデータ無し
     ' 　　　　　-1以下=エラー
     '-----------------------------------------------------------------------------------
-    Public Function DeleteOneDenpyo(ByRef PI_HdStruct As MitHeader, _
+    Public Function DeleteOneDenpyo(ByRef PI_HdStruct As gtypMitHd, _
                                   ByVal PI_MntYmd As String, _
                                   ByVal PI_CanCommit As Boolean, _
                                   ByRef PO_ErrMsg As String) As Integer
@@ -1146,25 +1146,25 @@ PROC_EXIT:
             '入力可能年月日(受発注)チェック
 
             '受発注入力可能年月日自がNullまたは空白でない場合
-            If Trim(AppConfig.gunyINP_MIN_YMD_JYUHTU) <> "" Then
+            If Trim(FK01.gunyINP_MIN_YMD_JYUHTU) <> "" Then
 
                 '見積伝票日付が入力可能年月日自より小さい場合
-                If AppConfig.gunyINP_MIN_YMD_JYUHTU > PI_HdStruct.DEN_YMD Then
+                If FK01.gunyINP_MIN_YMD_JYUHTU > PI_HdStruct.DEN_YMD Then
 
                     PO_ErrMsg = "伝票日付には、受発注入力可能年月日自(" & _
-                                ToYMDFormat(AppConfig.gunyINP_MIN_YMD_JYUHTU, FORMAT_DATE_TYPE.SLASH_YMD) & _
+                                ToYMDFormat(FK01.gunyINP_MIN_YMD_JYUHTU, FORMAT_DATE_TYPE.SLASH_YMD) & _
                                 ")以降の日付のみ入力可能です。"
                     GoTo PROC_EXIT
                 End If
             End If
 
             '受発注入力可能年月日至がNullまたは空白でない場合
-            If Trim(AppConfig.gunyINP_MAX_YMD_JYUHTU) <> "" Then
+            If Trim(FK01.gunyINP_MAX_YMD_JYUHTU) <> "" Then
 
                 '見積伝票日付が入力可能年月日至より大きい場合
-                If PI_HdStruct.DEN_YMD > AppConfig.gunyINP_MAX_YMD_JYUHTU Then
+                If PI_HdStruct.DEN_YMD > FK01.gunyINP_MAX_YMD_JYUHTU Then
                     PO_ErrMsg = "伝票日付には、受発注入力可能年月日至(" & _
-                        ToYMDFormat(AppConfig.gunyINP_MAX_YMD_JYUHTU, FORMAT_DATE_TYPE.SLASH_YMD) & _
+                        ToYMDFormat(FK01.gunyINP_MAX_YMD_JYUHTU, FORMAT_DATE_TYPE.SLASH_YMD) & _
                         ")以下の日付のみ入力可能です。"
                     GoTo PROC_EXIT
                 End If
@@ -1349,7 +1349,7 @@ PROC_EXIT:
     ' 【戻り値】   0=正常
     ' 　　　　　-1以下=エラー
     '-----------------------------------------------------------------------------------
-    Public Function Insert_D01_MIT_HD(ByRef PI_HdStruct As MitHeader, _
+    Public Function Insert_D01_MIT_HD(ByRef PI_HdStruct As gtypMitHd, _
                                         ByVal PI_MntYmd As String, _
                                         ByRef PO_ErrMsg As String) As Integer
 
@@ -1454,8 +1454,8 @@ PROC_EXIT:
             Dim intTotalKin As Integer = 0
             Dim decTotalKin As Decimal = 0
             For intRow As Integer = 0 To PI_HdStruct.Bd.Count - 1
-                If PI_HdStruct.Bd.Item(intRow).KousinSiji <> UpdateKind.Del Then
-                    Dim strctBd As MitBody = PI_HdStruct.Bd.Item(intRow)
+                If PI_HdStruct.Bd.Item(intRow).KousinSiji <> enmKouSiji.Del Then
+                    Dim strctBd As gtypMitBd = PI_HdStruct.Bd.Item(intRow)
                     '削除チェックなし かつ ロス対象外 は合計金額に加算する
                     If strctBd.DelChk = False AndAlso strctBd.LOSS_FL = 0 Then
                         decTotalKin += strctBd.ZEIOFF + strctBd.IKKATUZEI
@@ -1479,7 +1479,7 @@ PROC_EXIT:
             strSQL.AppendLine(" " & decTotalKin & ", ")
             strSQL.AppendLine(" " & intTotalKin & ", ")
             strSQL.AppendLine(" 'D06', ")                   'プロジェクト名に応じた値を設定
-            strSQL.AppendLine(" N'" & AppConfig.gstrTanmatuName & "', ")
+            strSQL.AppendLine(" N'" & FK01.gstrTanmatuName & "', ")
             strSQL.AppendLine(" '" & PI_MntYmd & "', ")     'TRK_YMD
             strSQL.AppendLine(" '" & PI_MntYmd & "', ")     'MNT_YMD
             strSQL.AppendLine(" '" & PI_MntYmd & "', ")     'CHG_YMD
@@ -1531,7 +1531,7 @@ PROC_EXIT:
     ' 【戻り値】   0=正常
     ' 　　　　　-1以下=エラー
     '-----------------------------------------------------------------------------------
-    Public Function Update_D01_MIT_HD(ByRef PI_HdStruct As MitHeader, _
+    Public Function Update_D01_MIT_HD(ByRef PI_HdStruct As gtypMitHd, _
                                          ByVal PI_MntYmd As String, _
                                          ByRef PO_ErrMsg As String) As Integer
 
@@ -1585,8 +1585,8 @@ PROC_EXIT:
             Dim decTotalKin As Decimal = 0
             For intRow As Integer = 0 To PI_HdStruct.Bd.Count - 1
 
-                If PI_HdStruct.Bd.Item(intRow).KousinSiji <> UpdateKind.Del Then
-                    Dim strctBd As MitBody = PI_HdStruct.Bd.Item(intRow)
+                If PI_HdStruct.Bd.Item(intRow).KousinSiji <> enmKouSiji.Del Then
+                    Dim strctBd As gtypMitBd = PI_HdStruct.Bd.Item(intRow)
                     '削除チェックなし かつ ロス対象外 は合計金額に加算する
                     If strctBd.DelChk = False AndAlso strctBd.LOSS_FL = 0 Then
                         decTotalKin += strctBd.ZEIOFF + strctBd.IKKATUZEI
@@ -1610,7 +1610,7 @@ PROC_EXIT:
             strSQL.AppendLine(" TOTAL_KIN = " & decTotalKin & ", ")
             strSQL.AppendLine(" LINE_CNT = " & intTotalKin & ", ")
             strSQL.AppendLine(" MNT_PG_ID = 'D06', ")   'プロジェクト名に応じた値を設定
-            strSQL.AppendLine(" MNT_PC_NM = N'" & AppConfig.gstrTanmatuName & "', ")
+            strSQL.AppendLine(" MNT_PC_NM = N'" & FK01.gstrTanmatuName & "', ")
             strSQL.AppendLine(" MNT_YMD = '" & PI_MntYmd & "', ")
             strSQL.AppendLine(" CHG_YMD = '" & PI_MntYmd & "', ")
             strSQL.AppendLine(" INPMAN = '" & PI_HdStruct.INPMAN & "', ")
@@ -1730,7 +1730,7 @@ PROC_EXIT:
     Public Function Insert_D02_MIT_BD(ByVal PI_KaisyaCd As String, _
                                       ByVal MDataNo As Integer, _
                                       ByVal PI_JyuNo As String, _
-                                      ByRef PI_BdStruct As MitBody, _
+                                      ByRef PI_BdStruct As gtypMitBd, _
                                       ByVal PI_MntYmd As String, _
                                       ByRef PO_ErrMsg As String) As Integer
 
@@ -1917,7 +1917,7 @@ PROC_EXIT:
     Public Function Update_D02_MIT_BD(ByVal PI_KaisyaCd As String, _
                                       ByVal MDataNo As Integer, _
                                       ByVal PI_JyuNo As String, _
-                                      ByRef PI_BdStruct As MitBody, _
+                                      ByRef PI_BdStruct As gtypMitBd, _
                                       ByVal PI_MntYmd As String, _
                                       ByRef PO_ErrMsg As String) As Integer
 
@@ -2537,7 +2537,7 @@ PROC_EXIT:
 
     End Function
 
-    Public Structure MitBody               '見積ボディ情報
+    Public Structure gtypMitBd               '見積ボディ情報
         Public DelChk As Boolean
         Public MMEI_SEQ As Integer          '明細SEQ
         Public LINE_NO As Integer           '行番号
@@ -2593,7 +2593,7 @@ PROC_EXIT:
         Public CHG_YMD As String            '取込年月日
         Public INPMAN As String             '入力者コード
         Public CNTER As Integer             '更新カウンタ
-        Public KousinSiji As UpdateKind     '更新指示 0：変更無し、1：追加レコード、2：更新レコード、-1:削除
+        Public KousinSiji As enmKouSiji     '更新指示 0：変更無し、1：追加レコード、2：更新レコード、-1:削除
         Public DENKU_RM As String           '伝票区分略名
         Public SOUKO_RM As String           '倉庫略名
         Public Sou_JIGYOU_CD As String      '倉庫の事業所コード
@@ -2611,7 +2611,7 @@ PROC_EXIT:
         Public Hin_SUR_ZAI_TNK As Decimal       '数量_在庫単価
         Public Hin_JUR_ZAI_TNK As Decimal       '重量_在庫単価
         Public Hin_LEAD_TIME As Integer         '所要時間
-        Public Hin_ZAIKO_YOUHI As StockRequirementFlag    '在庫要否区分
+        Public Hin_ZAIKO_YOUHI As genmZaikoYouhi    '在庫要否区分
         Public Hin_GENKA_HOU As genmGenkaHou    '原価方法区分
         Public Hin_SUR_KANRI_KBN As genmSurKanriKbn '数量_管理区分
         Public Hin_KNG_HSU_FL As genmKngHsuFl       '金額_端数_区分
@@ -2681,7 +2681,7 @@ PROC_EXIT:
             CHG_YMD = ""
             INPMAN = ""
             CNTER = -1
-            KousinSiji = UpdateKind.Skip
+            KousinSiji = enmKouSiji.Nasi
             DENKU_RM = ""
             SOUKO_RM = ""
             Sou_JIGYOU_CD = ""
@@ -2699,7 +2699,7 @@ PROC_EXIT:
             Hin_SUR_ZAI_TNK = 0
             Hin_JUR_ZAI_TNK = 0
             Hin_LEAD_TIME = 0
-            Hin_ZAIKO_YOUHI = StockRequirementFlag.NotNeed
+            Hin_ZAIKO_YOUHI = genmZaikoYouhi.NotNeed
             Hin_GENKA_HOU = genmGenkaHou.StandardCost
             Hin_SUR_KANRI_KBN = genmSurKanriKbn.KanriSur
             Hin_KNG_HSU_FL = genmKngHsuFl.Down
@@ -2715,15 +2715,15 @@ PROC_EXIT:
 
         End Sub
 
-        Public Function Clone() As MitBody
-            Dim stbRet As MitBody
+        Public Function Clone() As gtypMitBd
+            Dim stbRet As gtypMitBd
             Dim objClone As Object
 
             objClone = Me.MemberwiseClone()
             If objClone Is Nothing Then
                 stbRet = Nothing
             Else
-                stbRet = CType(objClone, MitBody)
+                stbRet = CType(objClone, gtypMitBd)
             End If
 
             Return stbRet
@@ -2731,7 +2731,7 @@ PROC_EXIT:
         End Function
     End Structure
 
-    Public Structure MitHeader
+    Public Structure gtypMitHd
         Public KAISYA_CD As String        '会社コード
         Public MDATA_NO As Integer          '見積データNo
         Public MIT_NO As String             '見積番号
@@ -2780,8 +2780,8 @@ PROC_EXIT:
         Public KNG_HSU_FL As genmKngHsuFl   '金額_端数_区分
         Public TAX_HSU_FL As genmTaxHsuFl   '消費税_端数_区分
         Public CNTER_Tok As Integer         '得意先マスタ更新カウンタ   初期値：-1
-        Public Bd As List(Of MitBody)
-        Public KousinSiji As UpdateKind '更新指示 0：変更無し、1：追加レコード、2：更新レコード、-1:削除
+        Public Bd As List(Of gtypMitBd)
+        Public KousinSiji As enmKouSiji '更新指示 0：変更無し、1：追加レコード、2：更新レコード、-1:削除
         Public IsGetNewDenNo As Boolean     '新規取得した伝票Noが必要
         Public TIKU_NM As String             '地区名
         Public TOKSK_RM As String           '得意先略名
@@ -2841,9 +2841,9 @@ PROC_EXIT:
             KNG_HSU_FL = genmKngHsuFl.Down
             TAX_HSU_FL = genmTaxHsuFl.Down
             CNTER_Tok = -1
-            Bd = New List(Of MitBody)
+            Bd = New List(Of gtypMitBd)
             Bd.Clear()
-            KousinSiji = UpdateKind.Skip
+            KousinSiji = enmKouSiji.Nasi
             IsGetNewDenNo = False
             TIKU_NM = ""
             TOKSK_RM = ""
@@ -2855,19 +2855,19 @@ PROC_EXIT:
 
         End Sub
 
-        Public Function Clone() As MitHeader
-            Dim stbRet As MitHeader
+        Public Function Clone() As gtypMitHd
+            Dim stbRet As gtypMitHd
             Dim objClone As Object
 
             objClone = Me.MemberwiseClone()
             If objClone Is Nothing Then
                 stbRet = Nothing
             Else
-                stbRet = CType(objClone, MitHeader)
+                stbRet = CType(objClone, gtypMitHd)
             End If
 
-            Dim WK_Bd As New List(Of MitBody)
-            Dim WK_Bd_Rand As New List(Of MitBody)
+            Dim WK_Bd As New List(Of gtypMitBd)
+            Dim WK_Bd_Rand As New List(Of gtypMitBd)
             For intRow As Integer = 0 To Bd.Count - 1
                 WK_Bd.Add(Me.Bd(intRow).Clone)
                 WK_Bd_Rand.Add(Me.Bd(intRow).Clone)
@@ -2920,9 +2920,9 @@ PROC_EXIT:
 
     End Structure
 
-    Public Enum UpdateKind
+    Public Enum enmKouSiji
         Del = -1          '削除指示
-        Skip = 0          '処理なし
+        Nasi = 0          '処理なし
         Add = 1          '追加レコード
         Upd = 2          '更新レコード
     End Enum

@@ -1,6 +1,5 @@
 namespace MiteRio
 {
-    using Lornefen;
     using FarPoint.Win.Spread;
     using GrapeCity.Win.Editors;
     using Microsoft.VisualBasic;

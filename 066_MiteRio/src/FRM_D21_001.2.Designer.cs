@@ -3,7 +3,6 @@ using System.Data.SqlClient;
 using Microsoft.VisualBasic;
 using System;
 using System.Windows.Forms;
-using LornefenCustomControl;
 using System.Collections.Generic;
 namespace MiteRio
 {
@@ -203,7 +202,7 @@ namespace MiteRio
 						if (Strings.StrComp(Strings.Trim(PI_JyuData.Bd[ix].NOUKI_YMD), "", CompareMethod.Binary) != 0)
 						{
 							//納期日は他とちょっと異なる
-							udt_HtuBd.NOUKI_YMD = CPProjLornefenCommon.Com06.Com06_ToDate(PI_JyuData.Bd[ix].NOUKI_YMD, CPProjLornefenCommon.Com06.DATESTR_TYPE.YMD).AddDays(checked(PI_JyuData.Bd[ix].Hin_LEAD_TIME * -1)).ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo);
+							udt_HtuBd.NOUKI_YMD = Com06.Com06_ToDate(PI_JyuData.Bd[ix].NOUKI_YMD, Com06.DATESTR_TYPE.YMD).AddDays(checked(PI_JyuData.Bd[ix].Hin_LEAD_TIME * -1)).ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo);
 						}
 						udt_HtuBd.INSU = PI_JyuData.Bd[ix].INSU;
 						udt_HtuBd.SUR_TANI_NM = PI_JyuData.Bd[ix].SUR_TANI_NM;
@@ -288,7 +287,7 @@ namespace MiteRio
 							case "010":
 							case "020":
 									//仕入金抹消端数
-									udt_HtuBd.KIN = Conversions.ToDecimal(CPProjLornefenCommon.Com07.COM07_RoundDecimal(Convert.ToDouble(udt_HtuBd.SUR * udt_HtuBd.TANKA), 0, (CPProjLornefenCommon.Com07.Com07_RoundKbn)PO_HtuData.KNG_HSU_FL, true));
+									udt_HtuBd.KIN = Conversions.ToDecimal(Com07.COM07_RoundDecimal(Convert.ToDouble(udt_HtuBd.SUR * udt_HtuBd.TANKA), 0, (Com07.Com07_RoundKbn)PO_HtuData.KNG_HSU_FL, true));
 									break;
 
 							default:
@@ -299,7 +298,7 @@ namespace MiteRio
 									else
 									{
 										//仕入金抹消端数
-										udt_HtuBd.KIN = Conversions.ToDecimal(CPProjLornefenCommon.Com07.COM07_RoundDecimal(Convert.ToDouble(udt_HtuBd.SUR * udt_HtuBd.TANKA), 0, (CPProjLornefenCommon.Com07.Com07_RoundKbn)PO_HtuData.KNG_HSU_FL, true));
+										udt_HtuBd.KIN = Conversions.ToDecimal(Com07.COM07_RoundDecimal(Convert.ToDouble(udt_HtuBd.SUR * udt_HtuBd.TANKA), 0, (Com07.Com07_RoundKbn)PO_HtuData.KNG_HSU_FL, true));
 									}
 									break;
 						}
@@ -513,7 +512,7 @@ namespace MiteRio
 							case "010":
 							case "020":
 									//仕入金抹消端数
-									udt_HtuBd.KIN = Conversions.ToDecimal(CPProjLornefenCommon.Com07.COM07_RoundDecimal(Convert.ToDouble(udt_HtuBd.SUR * udt_HtuBd.TANKA), 0, (CPProjLornefenCommon.Com07.Com07_RoundKbn)PO_HtuData.KNG_HSU_FL, true));
+									udt_HtuBd.KIN = Conversions.ToDecimal(Com07.COM07_RoundDecimal(Convert.ToDouble(udt_HtuBd.SUR * udt_HtuBd.TANKA), 0, (Com07.Com07_RoundKbn)PO_HtuData.KNG_HSU_FL, true));
 									break;
 
 							default:
@@ -524,7 +523,7 @@ namespace MiteRio
 									else
 									{
 										//仕入金抹消端数
-										udt_HtuBd.KIN = Conversions.ToDecimal(CPProjLornefenCommon.Com07.COM07_RoundDecimal(Convert.ToDouble(udt_HtuBd.SUR * udt_HtuBd.TANKA), 0, (CPProjLornefenCommon.Com07.Com07_RoundKbn)PO_HtuData.KNG_HSU_FL, true));
+										udt_HtuBd.KIN = Conversions.ToDecimal(Com07.COM07_RoundDecimal(Convert.ToDouble(udt_HtuBd.SUR * udt_HtuBd.TANKA), 0, (Com07.Com07_RoundKbn)PO_HtuData.KNG_HSU_FL, true));
 									}
 									break;
 						}

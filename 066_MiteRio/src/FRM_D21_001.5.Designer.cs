@@ -156,7 +156,7 @@ namespace MiteRio
                         spd1_Main = sheet;
 
                         //現掛チェック
-                        if (m_DenkuHtu[DenkuIdx].GENKAKE_FL != FKDef.genmGenKakeFl.Null && m_DenkuHtu[DenkuIdx].GENKAKE_FL != m_Target.GENKAKE_FL)
+                        if (m_DenkuHtu[DenkuIdx].GENKAKE_FL != FKDef.genmGenKakeFl.None && m_DenkuHtu[DenkuIdx].GENKAKE_FL != m_Target.GENKAKE_FL)
                         {
                             PO_ErrRow = Spd1LngRow + m_SpdInfo.Fld[1].Dan;
                             PO_ErrCol = m_SpdInfo.Fld[1].Retu;
@@ -336,7 +336,7 @@ namespace MiteRio
                                         else
                                         {
                                             // 加工あり
-                                            if (m_HtuNew.Bd[BdIdx].Hin_LOT_FL == FKDef.genmLot_fl.Null && m_HtuNew.Bd[BdIdx].CHOKUSO_FL == FKDef.genmChokusoFl.Off)
+                                            if (m_HtuNew.Bd[BdIdx].Hin_LOT_FL == FKDef.genmLotFl.Normal && m_HtuNew.Bd[BdIdx].CHOKUSO_FL == FKDef.genmChokusoFl.Off)
                                             {
                                                 PO_ErrRow = Spd1LngRow + m_SpdInfo.Fld[21].Dan;
                                                 PO_ErrCol = m_SpdInfo.Fld[21].Retu;

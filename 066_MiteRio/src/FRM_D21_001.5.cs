@@ -7,7 +7,6 @@ using GrapeCity.Win.Editors;
 using FarPoint.Win.Spread;
 using Microsoft.VisualBasic;
 using Microsoft.VisualBasic.CompilerServices;
-using ShConDat;
 
 namespace MiteRio
 {

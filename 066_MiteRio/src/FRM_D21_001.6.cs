@@ -374,7 +374,7 @@ namespace MiteRio
 						}
 						else
 						{
-							Com09.SetFocusToNextControl(this, pnlHd, cboutForward: true, cbFocusFirstMode: true, cbDataLock: true);
+							Com09.SetFocusToNextControl(this, pnlHd, true, true, true);
 						}
 
 						objFocusControl = null;
@@ -756,7 +756,7 @@ namespace MiteRio
 						}
 						else
 						{
-							Com09.SetFocusToNextControl(this, pnlHd, cboutForward: true, cbFocusFirstMode: true, cbDataLock: true);
+							Com09.SetFocusToNextControl(this, pnlHd, true, true, true);
 						}
 
 						objFocusControl = null;
@@ -979,7 +979,7 @@ namespace MiteRio
 					}
 					else
 					{
-						Com09.SetFocusToNextControl(this, pnlHd, cboutForward: true, cbFocusFirstMode: true, cbDataLock: true);
+						Com09.SetFocusToNextControl(this, pnlHd, true, true, true);
 					}
 
 					objFocusControl = null;

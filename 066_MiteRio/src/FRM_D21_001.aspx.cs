@@ -1,14 +1,6 @@
-using LornefenCMN;
-using LornefenCOM;
-using LornefenStd.CommonValidation;
-using LornefenStd.Dto;
-using CORE;
-using FKCOM;
-using FKDef;
-using FPUtil;
+using static MiteRio.FKDef;
 using GrapeCity.Win.Editors;
 using GrapeCity.Win.Editors.Fields;
-using GrapeCity.Win.Editors.SubControls;
 using Microsoft.VisualBasic;
 using Microsoft.VisualBasic.CompilerServices;
 using System;

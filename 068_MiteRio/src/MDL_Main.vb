@@ -2,7 +2,7 @@ Option Strict On
 Option Explicit On
 
 Imports System.Threading
-Imports MiteRio.SharedDefinitions
+Imports MiteRio.FKDef
 
 Module MDL_Main
 

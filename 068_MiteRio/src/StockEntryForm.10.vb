@@ -2,7 +2,7 @@ Imports FormCom
 Imports FarPoint.Win.Spread
 
 Partial Public Class StockEntryForm
-    Inherits MiteRio.BaseEntryForm
+    Inherits FRM_COM01_001
 
     '-------------------------------------------------------------------------------
     '   定数定義
@@ -183,7 +183,7 @@ Partial Public Class StockEntryForm
                 '****** 使用行に関する処理****** START
                 J_no = SpdComm.GetCellValue_String(spd1_Main, Row + m_SpdInfo.Fld(31).Dan, m_SpdInfo.Fld(31).Retu)
                 Dim J_aimai_flg As String = SpdComm.GetCellValue_String(spd1_Main, Row + m_SpdInfo.Fld(14).Dan, m_SpdInfo.Fld(14).Retu)
-                DenkuLookup.FK07_GetDenkuIdx(m_Denku, J_no)
+                FK07.FK07_GetDenkuIdx(m_Denku, J_no)
 
                 ' Row is the first sheet row of the record in stacked mode: m_curRow - (m_curRow
                 ' Mod DanSuu). For example, with DanSuu 2, row 5 gives 4. Each field's cell is Row
@@ -207,9 +207,9 @@ Partial Public Class StockEntryForm
                             ' m_MeisaiInput_Hin as it is.
                             If Buf <> m_MeisaiInput_Hin.HIN_CD Then
                                 Dim RetVal As Integer
-                                RetVal = ItemMasterRecords.FK02_Search_Hin(Buf, False, ItemMasterRecords.UsageKind.SiyoOn, "", "", "", 1, 0, 0, 0, 0, 0, 0)
+                                RetVal = FK02.FK02_Search_Hin(Buf, False, FK02.FK02Siyokbn.SiyoOn, "", "", "", 1, 0, 0, 0, 0, 0, 0)
                                 If RetVal = 0 Then
-                                    m_MeisaiInput_Hin = ItemMasterRecords.gusrFK02_Hin
+                                    m_MeisaiInput_Hin = FK02.gusrFK02_Hin
 
                                 Else
                                     With DirectCast(m_curEditor, Ctl_GcColorText)
@@ -238,9 +238,9 @@ Partial Public Class StockEntryForm
                         ' The lookup runs only while the held warehouse code is blank. Its key is
                         ' the text of txtEditorStr_Nm, not Buf.
                         If m_MeisaiInput_Souko.Soukoinfo.SOUKO_CD.Trim = "" Then
-                            ItemMasterRecords.FK02_Search_Souko(txtEditorStr_Nm.Text.Trim, False, ItemMasterRecords.UsageKind.SiyoAll, "")
-                            m_MeisaiInput_Souko.Soukoinfo.SOUKO_CD = ItemMasterRecords.gusrFK02_Souko.SOUKO_CD
-                            m_MeisaiInput_Souko.Soukoinfo.SOUKO_RM = ItemMasterRecords.gusrFK02_Souko.SOUKO_RM
+                            FK02.FK02_Search_Souko(txtEditorStr_Nm.Text.Trim, False, FK02.FK02Siyokbn.SiyoAll, "")
+                            m_MeisaiInput_Souko.Soukoinfo.SOUKO_CD = FK02.gusrFK02_Souko.SOUKO_CD
+                            m_MeisaiInput_Souko.Soukoinfo.SOUKO_RM = FK02.gusrFK02_Souko.SOUKO_RM
                         End If
                         SpdComm.SetCellValue_String(spd1_Main, Row + m_SpdInfo.Fld(12).Dan, m_SpdInfo.Fld(12).Retu, m_MeisaiInput_Souko.Soukoinfo.SOUKO_CD, UpdateOK)
                         If UpdateOK = True Then
@@ -280,7 +280,7 @@ Partial Public Class StockEntryForm
                             SpdInput_On_Insu(Row, True)
                         End If
                     Case 16
-                        Buf = DateFormatter.Com06_StrCut(Buf, 4, "L", False).Trim
+                        Buf = Com06.Com06_StrCut(Buf, 4, "L", False).Trim
                         SpdComm.SetCellValue_String(spd1_Main, Row + m_SpdInfo.Fld(16).Dan, m_SpdInfo.Fld(16).Retu, Buf, UpdateOK)
                     Case 17
                         SpdComm.SetCellValue_Decimal(spd1_Main, Row + m_SpdInfo.Fld(17).Dan, _

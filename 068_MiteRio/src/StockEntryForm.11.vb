@@ -1,7 +1,7 @@
 Imports GrapeCity.Win.Editors
 
 Partial Public Class StockEntryForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
 #Region "モード"
 #End Region
@@ -30,7 +30,7 @@ Partial Public Class StockEntryForm
             ' While a dropdown is open, the item index comes from m_curEditor.Tag, not from
             ' sender. For item 4 only, Up and Down leave through the end label with Handled still
             ' False, so the open list gets those keys instead of the grid.
-            If ControlDefaults.GetCustomControlIsDroppedDown(sender) Then
+            If CtlDef.GetCustomControlIsDroppedDown(sender) Then
                 If IsNumeric(m_curEditor.Tag) Then
                     WrkItemIdx = m_curEditor.Tag
                 End If

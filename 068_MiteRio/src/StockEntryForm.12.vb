@@ -1,5 +1,5 @@
 Partial Public Class StockEntryForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
 #Region "定数"
 #End Region
@@ -50,17 +50,17 @@ Partial Public Class StockEntryForm
 
             '担当
             With txtTanCd
-                .Text = AppCore.gstrInpMan
+                .Text = FK01.gstrInpMan
                 .Modified = False
             End With
 
             ' A negative result stops setup before m_Tanto is filled. The result is read
             ' afterwards from the shared gusrFK02_Tanto, so the search must run first.
-            If ItemMasterRecords.FK02_Search_Tanto(txtTanCd.Text, False, ItemMasterRecords.UsageKind.SiyoAll, "", "") < 0 Then
+            If FK02.FK02_Search_Tanto(txtTanCd.Text, False, FK02.FK02Siyokbn.SiyoAll, "", "") < 0 Then
                 Exit Try
             End If
             '担当者構造体に検索結果を反映
-            m_Tanto = ItemMasterRecords.gusrFK02_Tanto
+            m_Tanto = FK02.gusrFK02_Tanto
             '画面表示
             With m_Tanto
 
@@ -82,17 +82,17 @@ Partial Public Class StockEntryForm
             ' Index 4 offers the fixed kinds 711, 712 and 790, with 711 as default. Every other
             ' index offers the kind in the selected item's Tag plus 790, with the Tag as default.
             If Me.cboSyoriKbn.SelectedIndex = 4 Then
-                If DenkuLookup.FK07_SetDenkuLst("7", m_Denku, cboEditor_Denku, strErrInfo, 1, "(C06.DENKU_CD IN ('711','712', '790'))", False) < 0 Then
+                If FK07.FK07_SetDenkuLst("7", m_Denku, cboEditor_Denku, strErrInfo, 1, "(C06.DENKU_CD IN ('711','712', '790'))", False) < 0 Then
                     Exit Try
                 End If
                 '初期表示を設定
-                Me.m_nInitDenkuIdx = DenkuLookup.FK07_GetDenkuIdx(m_Denku, "711")
+                Me.m_nInitDenkuIdx = FK07.FK07_GetDenkuIdx(m_Denku, "711")
             Else
-                If DenkuLookup.FK07_SetDenkuLst("7", m_Denku, cboEditor_Denku, strErrInfo, 1, "(C06.DENKU_CD IN ('" & CStr(Me.cboSyoriKbn.SelectedItem.Tag) & "', '790'))", False) < 0 Then
+                If FK07.FK07_SetDenkuLst("7", m_Denku, cboEditor_Denku, strErrInfo, 1, "(C06.DENKU_CD IN ('" & CStr(Me.cboSyoriKbn.SelectedItem.Tag) & "', '790'))", False) < 0 Then
                     Exit Try
                 End If
                 '初期表示を設定
-                Me.m_nInitDenkuIdx = DenkuLookup.FK07_GetDenkuIdx(m_Denku, Me.cboSyoriKbn.SelectedItem.Tag)
+                Me.m_nInitDenkuIdx = FK07.FK07_GetDenkuIdx(m_Denku, Me.cboSyoriKbn.SelectedItem.Tag)
             End If
 
             '員数単行
@@ -115,7 +115,7 @@ Partial Public Class StockEntryForm
             End With
 
             ' The lot column is shown only when lots are required.
-            If AppCore.gunyLOT_YOUHI = SharedDefinitions.genmLotYouhi.Need Then
+            If FK01.gunyLOT_YOUHI = FKDef.genmLotYouhi.Need Then
                 Me.spd1_Main.Columns(m_SpdInfo.Fld(2).Retu).Visible = True
             Else
                 Me.spd1_Main.Columns(m_SpdInfo.Fld(2).Retu).Visible = False
@@ -133,7 +133,7 @@ Partial Public Class StockEntryForm
             ' The order number columns get headings only when the feature is on and the kind is
             ' index 2 or 4. Otherwise only the heading text is blanked, and the columns are not
             ' hidden.
-            If (AppCore.gkinoNYUSYUKO_USE_JYUNOMEISAI = True) AndAlso (Me.cboSyoriKbn.SelectedIndex = 2 Or Me.cboSyoriKbn.SelectedIndex = 4) Then
+            If (FK01.gkinoNYUSYUKO_USE_JYUNOMEISAI = True) AndAlso (Me.cboSyoriKbn.SelectedIndex = 2 Or Me.cboSyoriKbn.SelectedIndex = 4) Then
                 '表示
                 With m_SpdInfo.Fld(24)
                     spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = "受注No"
@@ -308,7 +308,7 @@ Partial Public Class StockEntryForm
 
                 ' With the notes feature off, the note fields are cleared even when the record
                 ' carries notes.
-                If AppCore.gkinoNYUSYUKO_USE_TEKIYOU Then
+                If FK01.gkinoNYUSYUKO_USE_TEKIYOU Then
 
                     '摘要
                     Me.txtTekiCd.Text = m_NskNew.TEKI_CD
@@ -326,20 +326,20 @@ Partial Public Class StockEntryForm
                 ' For index 5 the list holds only the selected item's Tag, without '790', and
                 ' m_nInitDenkuIdx is not set in this branch.
                 If Me.cboSyoriKbn.SelectedIndex = 5 Then
-                    i = DenkuLookup.FK07_SetDenkuLst("7", m_Denku, cboEditor_Denku, strErrInfo, 1, "(C06.DENKU_CD IN ('" & CStr(Me.cboSyoriKbn.SelectedItem.Tag) & "'))", False)
+                    i = FK07.FK07_SetDenkuLst("7", m_Denku, cboEditor_Denku, strErrInfo, 1, "(C06.DENKU_CD IN ('" & CStr(Me.cboSyoriKbn.SelectedItem.Tag) & "'))", False)
                 ElseIf Me.cboSyoriKbn.SelectedIndex = 4 Then
-                    If DenkuLookup.FK07_SetDenkuLst("7", m_Denku, cboEditor_Denku, strErrInfo, 1, "(C06.DENKU_CD IN ('711','712', '790'))", False) < 0 Then
+                    If FK07.FK07_SetDenkuLst("7", m_Denku, cboEditor_Denku, strErrInfo, 1, "(C06.DENKU_CD IN ('711','712', '790'))", False) < 0 Then
                         i = -1
                     Else
                         '初期表示を設定
-                        Me.m_nInitDenkuIdx = DenkuLookup.FK07_GetDenkuIdx(m_Denku, "711")
+                        Me.m_nInitDenkuIdx = FK07.FK07_GetDenkuIdx(m_Denku, "711")
                     End If
                 Else
-                    i = DenkuLookup.FK07_SetDenkuLst("7", m_Denku, cboEditor_Denku, strErrInfo, 1, "(C06.DENKU_CD IN ('" & CStr(Me.cboSyoriKbn.SelectedItem.Tag) & "', '790'))", False)
+                    i = FK07.FK07_SetDenkuLst("7", m_Denku, cboEditor_Denku, strErrInfo, 1, "(C06.DENKU_CD IN ('" & CStr(Me.cboSyoriKbn.SelectedItem.Tag) & "', '790'))", False)
                     If i < 0 Then
                         i = -1
                     Else
-                        Me.m_nInitDenkuIdx = DenkuLookup.FK07_GetDenkuIdx(m_Denku, Me.cboSyoriKbn.SelectedItem.Tag)
+                        Me.m_nInitDenkuIdx = FK07.FK07_GetDenkuIdx(m_Denku, Me.cboSyoriKbn.SelectedItem.Tag)
                     End If
                 End If
             End With
@@ -370,7 +370,7 @@ Partial Public Class StockEntryForm
             End With
 
 
-            If (AppCore.gkinoNYUSYUKO_USE_JYUNOMEISAI = True) AndAlso (Me.cboSyoriKbn.SelectedIndex = 2 Or Me.cboSyoriKbn.SelectedIndex = 4) Then
+            If (FK01.gkinoNYUSYUKO_USE_JYUNOMEISAI = True) AndAlso (Me.cboSyoriKbn.SelectedIndex = 2 Or Me.cboSyoriKbn.SelectedIndex = 4) Then
                 '表示
                 With m_SpdInfo.Fld(24)
                     spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = "受注No"
@@ -389,7 +389,7 @@ Partial Public Class StockEntryForm
                 End With
 
             End If
-            If AppCore.gunyLOT_YOUHI = SharedDefinitions.genmLotYouhi.Need Then
+            If FK01.gunyLOT_YOUHI = FKDef.genmLotYouhi.Need Then
                 Me.spd1_Main.Columns(m_SpdInfo.Fld(2).Retu).Visible = True
             Else
                 Me.spd1_Main.Columns(m_SpdInfo.Fld(2).Retu).Visible = False
@@ -478,12 +478,12 @@ Partial Public Class StockEntryForm
 
             'ここでKey Itemクリア
             '採番
-            If AppCore.FK01_GetSaiban(False, "7", m_KjnDate.DefaultDenYmd, m_Saiban.SAIBANHOU, m_Saiban.DATA_NO _
+            If FK01.FK01_GetSaiban(False, "7", m_KjnDate.DefaultDenYmd, m_Saiban.SAIBANHOU, m_Saiban.DATA_NO _
                                     , m_Saiban.DEN_NO, strErrInfo, m_Saiban.MIN_NO, m_Saiban.MAX_NO) <> 0 Then
                 Exit Try
             End If
             '自動採番ならblank
-            If m_Saiban.SAIBANHOU <> SharedDefinitions.genmSaibanHou.Nyuryoku Then
+            If m_Saiban.SAIBANHOU <> FKDef.genmSaibanHou.Nyuryoku Then
                 strDen_No = m_Saiban.DEN_NO
             End If
 
@@ -576,7 +576,7 @@ Partial Public Class StockEntryForm
 
                 End With
 
-                If AppCore.gkinoNYUSYUKO_USE_TEKIYOU Then
+                If FK01.gkinoNYUSYUKO_USE_TEKIYOU Then
 
                     '摘要
                     Me.txtTekiCd.Text = .TEKI_CD
@@ -593,17 +593,17 @@ Partial Public Class StockEntryForm
 
                 If Me.cboSyoriKbn.SelectedIndex = 4 Then
 
-                    If DenkuLookup.FK07_SetDenkuLst("7", m_Denku, cboEditor_Denku, strErrInfo, 1, "(C06.DENKU_CD IN ('711','712', '790'))", False) < 0 Then
+                    If FK07.FK07_SetDenkuLst("7", m_Denku, cboEditor_Denku, strErrInfo, 1, "(C06.DENKU_CD IN ('711','712', '790'))", False) < 0 Then
                         Exit Try
                     End If
                     '初期表示を設定
-                    Me.m_nInitDenkuIdx = DenkuLookup.FK07_GetDenkuIdx(m_Denku, "711")
+                    Me.m_nInitDenkuIdx = FK07.FK07_GetDenkuIdx(m_Denku, "711")
                 Else
-                    If DenkuLookup.FK07_SetDenkuLst("7", m_Denku, cboEditor_Denku, strErrInfo, 1, "(C06.DENKU_CD IN ('" & CStr(Me.cboSyoriKbn.SelectedItem.Tag) & "', '790'))", False) < 0 Then
+                    If FK07.FK07_SetDenkuLst("7", m_Denku, cboEditor_Denku, strErrInfo, 1, "(C06.DENKU_CD IN ('" & CStr(Me.cboSyoriKbn.SelectedItem.Tag) & "', '790'))", False) < 0 Then
                         Exit Try
                     End If
                     '初期表示を設定
-                    Me.m_nInitDenkuIdx = DenkuLookup.FK07_GetDenkuIdx(m_Denku, Me.cboSyoriKbn.SelectedItem.Tag)
+                    Me.m_nInitDenkuIdx = FK07.FK07_GetDenkuIdx(m_Denku, Me.cboSyoriKbn.SelectedItem.Tag)
                 End If
 
 
@@ -626,7 +626,7 @@ Partial Public Class StockEntryForm
             End With
 
 
-            If (AppCore.gkinoNYUSYUKO_USE_JYUNOMEISAI = True) AndAlso (Me.cboSyoriKbn.SelectedIndex = 2 Or Me.cboSyoriKbn.SelectedIndex = 4) Then
+            If (FK01.gkinoNYUSYUKO_USE_JYUNOMEISAI = True) AndAlso (Me.cboSyoriKbn.SelectedIndex = 2 Or Me.cboSyoriKbn.SelectedIndex = 4) Then
                 '表示
                 With m_SpdInfo.Fld(24)
                     spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = "受注No"
@@ -645,7 +645,7 @@ Partial Public Class StockEntryForm
                 End With
 
             End If
-            If AppCore.gunyLOT_YOUHI = SharedDefinitions.genmLotYouhi.Need Then
+            If FK01.gunyLOT_YOUHI = FKDef.genmLotYouhi.Need Then
                 Me.spd1_Main.Columns(m_SpdInfo.Fld(2).Retu).Visible = True
             Else
                 Me.spd1_Main.Columns(m_SpdInfo.Fld(2).Retu).Visible = False

@@ -2,13 +2,13 @@ Option Strict Off
 Option Explicit On
 
 Imports System.Data.SqlClient
-Imports ItemMasterRecords
-Imports DenkuLookup
+Imports FK02
+Imports FK07
 Imports FarPoint.Win.Spread
 
 
 Partial Public Class StockEntryForm
-    Inherits MiteRio.BaseEntryForm
+    Inherits FRM_COM01_001
 
     '==========================================
     '   2.定数宣言
@@ -66,7 +66,7 @@ Partial Public Class StockEntryForm
             ' The screen is in Edit_1 at this point. Any early exit below leaves it there, and the
             ' Finally block still re-enables and shows the form. Only a full run reaches Edit_2.
             nRtn = ErrCheck_Edit_1(ctlFocus, strErrMsg, True)
-            If nRtn <> gcFK00_FuncComp Then Exit Sub
+            If nRtn <> Com01Def.Com01Err.Ok Then Exit Sub
 
             ' With edit rights and processing type 5, rows can still be deleted but not added or
             ' moved, and the slip date is made read-only below.
@@ -160,7 +160,7 @@ Partial Public Class StockEntryForm
                     End Select
 
                     'ロット内容設定
-                    If AppCore.gunyLOT_YOUHI = SharedDefinitions.genmLotYouhi.Need Then                                                                                                 'ロット管理利用ありの場合、ロット内容表示
+                    If FK01.gunyLOT_YOUHI = FKDef.genmLotYouhi.Need Then                                                                                                 'ロット管理利用ありの場合、ロット内容表示
                         spd1_Main.Columns(Me.m_SpdInfo.Fld(2).Retu).Visible = True
                     Else
                         spd1_Main.Columns(Me.m_SpdInfo.Fld(2).Retu).Visible = False
@@ -202,7 +202,7 @@ Partial Public Class StockEntryForm
             '③スプレッドデータセット
             '---------------------------------------
             nRtn = SetSpdFromList(m_NskNew.Bd, strErrMsg)
-            If nRtn <> gcFK00_FuncComp Then Exit Sub
+            If nRtn <> Com01Def.Com01Err.Ok Then Exit Sub
 
             '入出庫伝区の場合、入庫出庫の員数、重量を合計項目に追加
             If Me.cboSyoriKbn.SelectedIndex = 4 Then
@@ -283,7 +283,7 @@ Partial Public Class StockEntryForm
                     SubChangeMode(MyMode.Add_1)
 
                     '採番方法により、フォーカスを移動
-                    If m_Saiban.SAIBANHOU = SharedDefinitions.genmSaibanHou.Nyuryoku Then
+                    If m_Saiban.SAIBANHOU = FKDef.genmSaibanHou.Nyuryoku Then
                         ctlFocus = txtDenNo
                     Else
                         ctlFocus = cboSyoriKbn
@@ -393,18 +393,18 @@ Partial Public Class StockEntryForm
 
         Dim nRet As Integer
 
-        Dim usrNsk As List(Of InOutService.StockHeaderRecord) = New List(Of InOutService.StockHeaderRecord)()
+        Dim usrNsk As List(Of CLS_D41_Nsk.gtypNskHd) = New List(Of CLS_D41_Nsk.gtypNskHd)()
 
         Try
             ' The result starts as C_ERR_UNKNOWN, so every Exit Function below reports failure and
             ' only reaching the end returns C_ERR_NONE. PO_ErrMsg can stay empty on failure, for
             ' example when the user declines to reuse an existing slip number; then only
             ' PO_FocusCtl is set.
-            ErrCheck_Add_1 = C_ERR_UNKNOWN
+            ErrCheck_Add_1 = -255
             PO_FocusCtl = Nothing
             PO_ErrMsg = ""
 
-            If m_Saiban.SAIBANHOU = SharedDefinitions.genmSaibanHou.Nyuryoku Then
+            If m_Saiban.SAIBANHOU = FKDef.genmSaibanHou.Nyuryoku Then
                 If txtDenNo.Text = "" Then
                     PO_FocusCtl = txtDenNo
                     PO_ErrMsg = "伝票Noを入力して下さい。"
@@ -418,13 +418,13 @@ Partial Public Class StockEntryForm
                 End With
 
                 nRet = _nskData.GetDenpyoLst(usrNsk, PO_ErrMsg, True)
-                ' The single slip number is searched as both ends of the range. gcFK00_Warn lets
-                ' the check go on. gcFK00_FuncComp means the number already exists, and continuing
+                ' The single slip number is searched as both ends of the range. Com01Def.Com01Err.Inv lets
+                ' the check go on. Com01Def.Com01Err.Ok means the number already exists, and continuing
                 ' needs a confirmation whose default button is No. Any other result stops with
                 ' whatever message the lookup left in PO_ErrMsg.
-                If nRet <> gcFK00_Warn Then
+                If nRet <> Com01Def.Com01Err.Inv Then
                     Select Case nRet
-                        Case gcFK00_FuncComp '既に存在する伝票の場合：確認
+                        Case Com01Def.Com01Err.Ok '既に存在する伝票の場合：確認
                             If MessageBox.Show("入力された伝票Noは既に存在していますが、" + vbNewLine + "この伝票Noで新規伝票の作成を続行しますか？", _
                                                C_GAMEN_NAME, _
                                                MessageBoxButtons.YesNo, _
@@ -501,12 +501,12 @@ Partial Public Class StockEntryForm
 
             If txtNyuSoukoCd.Text <> "" Then
                 ' The found warehouse is read from gusrFK02_Souko. The box is rewritten with the
-                ' master's code and marked unmodified. A message is set only for FK00_Warn; any
+                ' master's code and marked unmodified. A message is set only for Com01Def.Com01Err.Inv; any
                 ' other failure exits with PO_ErrMsg left empty.
-                nRet = FK02_Search_Souko(txtNyuSoukoCd.Text, False, ItemMasterRecords.UsageKind.SiyoAll, "")
-                If nRet <> FK00_FuncComp Then
+                nRet = FK02_Search_Souko(txtNyuSoukoCd.Text, False, FK02.FK02Siyokbn.SiyoAll, "")
+                If nRet <> Com01Def.Com01Err.Ok Then
                     PO_FocusCtl = txtNyuSoukoCd
-                    If nRet = FK00_Warn Then PO_ErrMsg = "入力された入庫先倉庫コードは存在しません。"
+                    If nRet = Com01Def.Com01Err.Inv Then PO_ErrMsg = "入力された入庫先倉庫コードは存在しません。"
                     Exit Function
                 End If
 
@@ -520,10 +520,10 @@ Partial Public Class StockEntryForm
 
 
             If txtSyuSoukoCd.Text <> "" Then
-                nRet = FK02_Search_Souko(txtSyuSoukoCd.Text, False, ItemMasterRecords.UsageKind.SiyoAll, "")
-                If nRet <> FK00_FuncComp Then
+                nRet = FK02_Search_Souko(txtSyuSoukoCd.Text, False, FK02.FK02Siyokbn.SiyoAll, "")
+                If nRet <> Com01Def.Com01Err.Ok Then
                     PO_FocusCtl = txtSyuSoukoCd
-                    If nRet = FK00_Warn Then PO_ErrMsg = "入力された出庫元倉庫コードは存在しません。"
+                    If nRet = Com01Def.Com01Err.Inv Then PO_ErrMsg = "入力された出庫元倉庫コードは存在しません。"
                     Exit Function
                 End If
 
@@ -539,7 +539,7 @@ Partial Public Class StockEntryForm
             ResetKjnDate(m_KjnDate.DefaultDenYmd, False)
 
             ' The date reset above runs only after every check has passed.
-            ErrCheck_Add_1 = C_ERR_NONE
+            ErrCheck_Add_1 = 0
 
         Catch ex As Exception
             With (New System.Diagnostics.StackTrace).GetFrame(0)

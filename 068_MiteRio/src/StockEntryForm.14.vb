@@ -5,7 +5,7 @@ Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
 
 Partial Public Class StockEntryForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
     '---------------------------------------------------------------------------------------------------------------------------------------------------------------
     '1.共通部分
@@ -444,7 +444,7 @@ Partial Public Class StockEntryForm
         ' Standard cost and stock unit prices are refreshed from the item values held on each
         ' line.
         Dim RtnVal As Integer = -255
-        Dim typBd As InOutService.gtypNskBd = Nothing
+        Dim typBd As CLS_D41_Nsk.gtypNskBd = Nothing
 
         Try
             PO_ErrMsg = ""
@@ -477,7 +477,7 @@ Partial Public Class StockEntryForm
         ' carries none of the source slip's identity or issued-lot counts. Unit prices are
         ' reloaded from the item values on each line.
         Dim RtnVal As Integer = -255
-        Dim typBd As InOutService.gtypNskBd = Nothing
+        Dim typBd As CLS_D41_Nsk.gtypNskBd = Nothing
 
         Try
             PO_ErrMsg = ""
@@ -673,7 +673,7 @@ Partial Public Class StockEntryForm
             PO_GenZaiko.JituSur = RuikeiSum.SUR
             PO_GenZaiko.JituJur = RuikeiSum.JUR
             '　有効在庫
-            If gunyYUKOUZAIKO_KBN = SharedDefinitions.genmYukoZaikoKbn.Yes Then
+            If gunyYUKOUZAIKO_KBN = FKDef.genmYukoZaikoKbn.Yes Then
                 PO_GenZaiko.YukoSur = RuikeiSum_Moto.SUR + HtuZanSur - JyuZanSur
                 PO_GenZaiko.YukoJur = RuikeiSum_Moto.JUR + HtuZanJur - JyuZanJur
             Else
@@ -725,16 +725,16 @@ Partial Public Class StockEntryForm
                 For i = 0 To j - .DanSuu + 1 Step .DanSuu
 
                     '削除
-                    bDel = SpdComm.GetCellValue_Boolean(Me.spd1_Main, i + .Fld(FID_D41_BD.DEL_FLG).Dan, .Fld(FID_D41_BD.DEL_FLG).Retu)
+                    bDel = SpdComm.GetCellValue_Boolean(Me.spd1_Main, i + .Fld(FieldId.DelChk).Dan, .Fld(FieldId.DelChk).Retu)
                     '部品コード
-                    sHin = SpdComm.GetCellValue_String(Me.spd1_Main, i + .Fld(FID_D41_BD.HIN_CD).Dan, .Fld(FID_D41_BD.HIN_CD).Retu)
+                    sHin = SpdComm.GetCellValue_String(Me.spd1_Main, i + .Fld(FieldId.HIN_CD).Dan, .Fld(FieldId.HIN_CD).Retu)
 
                     ' Lines marked deleted and lines for other items are skipped. Only the
                     ' argument is trimmed, so the cell text must match it exactly.
                     If Not bDel AndAlso sHin = PI_HinCd Then
 
-                        MeiSur += SpdComm.GetCellValue_Decimal(Me.spd1_Main, i + .Fld(FID_D41_BD.SUR).Dan, .Fld(FID_D41_BD.SUR).Retu)
-                        MeiJur += SpdComm.GetCellValue_Decimal(Me.spd1_Main, i + .Fld(FID_D41_BD.JUR).Dan, .Fld(FID_D41_BD.JUR).Retu)
+                        MeiSur += SpdComm.GetCellValue_Decimal(Me.spd1_Main, i + .Fld(FieldId.SUR).Dan, .Fld(FieldId.SUR).Retu)
+                        MeiJur += SpdComm.GetCellValue_Decimal(Me.spd1_Main, i + .Fld(FieldId.JUR).Dan, .Fld(FieldId.JUR).Retu)
 
                     End If
                 Next

@@ -2,7 +2,7 @@ Imports CtlCom
 Imports SpdComm
 
 Partial Public Class StockEntryForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
     '---------------------------------------------------------------------------------------------
     '変数定義
@@ -54,10 +54,10 @@ Partial Public Class StockEntryForm
             SqlStr &= "WHERE "
             ' Single quotes are doubled so the values stay inside their SQL literals.
             SqlStr &= " M52.HIN_CD = '" & Replace(PI_HinCd, "'", "''") & "' AND "
-            SqlStr &= " M52.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' "
+            SqlStr &= " M52.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
             HimabotarSet = New DataSet
-            errSth = AppGlobals.gcnnMain.ExecuteAdapter(SqlStr, HimabotarSet, "")
+            errSth = FK01.gcnnMain.ExecuteAdapter(SqlStr, HimabotarSet, "")
             If errSth <> 0 Then
                 If errSth = Com01Def.Com01Err.Inv Then
                     'データが０件だった場合
@@ -182,10 +182,9 @@ Partial Public Class StockEntryForm
             dt.Columns.Add("New_INSU", Type.GetType("System.Decimal"))
             dt.Columns.Add("New_JUR", Type.GetType("System.Decimal"))
 
-            ' Only update and copy modes read the previously saved slip in m_NskOld.
+            ' Only update mode reads the previously saved slip in m_NskOld.
             Select Case m_Mode
-                Case MyMode.UpdMode,
-                     MyMode.CopyMode
+                Case MyMode.Edit_2
                     ' Old quantities are gathered before the sheet is read so both sides fall into
                     ' the same groups.
                     With m_NskOld
@@ -281,7 +280,7 @@ Partial Public Class StockEntryForm
 
             'LOTデータを展開
             Select Case m_Mode
-                Case MyMode.NewMode, MyMode.CopyMode
+                Case MyMode.Add_2, MyMode.Edit_2
                     ' When row adding is allowed, the last DanSuu rows are the blank entry line
                     ' and are excluded from the count.
                     iMaxRow = spd1_Main.RowCount - 1
@@ -383,7 +382,7 @@ Partial Public Class StockEntryForm
                                         Else
                                             decSurGentanka = decKingaku / decInsu
                                         End If
-                                        decSurGentanka = CDec(RoundingUtil.COM07_RoundDecimal(CDbl(decSurGentanka), AppGlobals.gKetaTANKA_SYOSU_CALC, RoundingUtil.Com07_RoundKbn.UpDown, False))
+                                        decSurGentanka = CDec(Com07.COM07_RoundDecimal(CDbl(decSurGentanka), FK01.gKetaTANKA_SYOSU_CALC, Com07.Com07_RoundKbn.UpDown, False))
                                         decJurGentanka = decTanka
                                     Else
                                         decSurGentanka = decTanka
@@ -392,7 +391,7 @@ Partial Public Class StockEntryForm
                                         Else
                                             decJurGentanka = decKingaku / decJur
                                         End If
-                                        decJurGentanka = CDec(RoundingUtil.COM07_RoundDecimal(CDbl(decJurGentanka), AppGlobals.gKetaTANKA_SYOSU_CALC, RoundingUtil.Com07_RoundKbn.UpDown, False))
+                                        decJurGentanka = CDec(Com07.COM07_RoundDecimal(CDbl(decJurGentanka), FK01.gKetaTANKA_SYOSU_CALC, Com07.Com07_RoundKbn.UpDown, False))
                                     End If
                                     dr("SOUKO_CD") = strSoukoCd
                                     dr("HIN_CD") = strHinCd

@@ -6,7 +6,7 @@ Imports GrapeCity.Win.Editors
 Partial Public Class StockEntryForm
 
 
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
     '画面タイトル表示用
 
@@ -17,14 +17,14 @@ Partial Public Class StockEntryForm
     '　　　　　　・指定行の明細情報を元にロット在庫照会を表示し、選択されたロットを返す。
     '　戻り値　　Integer    0=正常
     '************************************************************************************************
-    Private Function ShowLotZaikoBox(ByVal PI_FirstRow As Integer, ByVal PI_CanSelect As Boolean, ByRef PO_SelLot As LotSelection.SelectedLot, ByVal PI_KeyDownF3 As Boolean, _
+    Private Function ShowLotZaikoBox(ByVal PI_FirstRow As Integer, ByVal PI_CanSelect As Boolean, ByRef PO_SelLot As FK13Lot.gtypFK13SelLot, ByVal PI_KeyDownF3 As Boolean, _
                                      Optional ByVal PI_SearchLotNo As String = "") As Integer
         ' Any early exit or exception returns -255. Only a completed selection sets 0, and the
         ' back button sets 100.
         ShowLotZaikoBox = -255
         Dim rtn As Integer
         Dim ErrMsg As String = ""
-        Dim Arg As LotSelection.gtypFK13LotZaikoArg = Nothing
+        Dim Arg As FK13Lot.gtypFK13LotZaikoArg = Nothing
 
         '明細行タイプのエラー情報
         Dim DenKu As String = ""
@@ -123,16 +123,16 @@ Partial Public Class StockEntryForm
             '伝区が511,521の場合は、モード1でロット在庫照会を呼ぶ
             If DenKu = "511" Or DenKu = "521" Then
                 ' Slip types 511 and 521 always use mode 1, even when called from F3.
-                rtn = LotSelection.ShowSansyo(Me, Arg, PO_SelLot, 1, False)
+                rtn = FK13Lot.ShowSansyo(Me, Arg, PO_SelLot, 1, False)
 
             Else
                 'F3で呼ばれたか通常かで表示モードを変えて呼ぶ
                 If PI_KeyDownF3 Then
                     '入力時'
-                    rtn = LotSelection.ShowSansyo(Me, Arg, PO_SelLot, 2, False)
+                    rtn = FK13Lot.ShowSansyo(Me, Arg, PO_SelLot, 2, False)
                 Else
                     '入力時'
-                    rtn = LotSelection.ShowSansyo(Me, Arg, PO_SelLot, 0, False)
+                    rtn = FK13Lot.ShowSansyo(Me, Arg, PO_SelLot, 0, False)
                 End If
             End If
 
@@ -177,7 +177,7 @@ Partial Public Class StockEntryForm
     '          out）PO_SelIdx      選択行
     '　戻り値　Integer            0=正常
     '************************************************************************************************
-    Private Function ShowSansyoForDenNo(ByVal PI_DataLst As List(Of InOutService.StockHeaderRecord), ByRef PO_SelIdx As Integer) As Integer
+    Private Function ShowSansyoForDenNo(ByVal PI_DataLst As List(Of CLS_D41_Nsk.gtypNskHd), ByRef PO_SelIdx As Integer) As Integer
 
         ' This stays -255 unless the lookup returns 0, including on cancel or exception.
         ShowSansyoForDenNo = -255
@@ -250,7 +250,7 @@ Partial Public Class StockEntryForm
                 .Width = 150
                 ' The summary column shows only when the application flag is on, but its data is
                 ' always filled.
-                .Visible = AppCore.gkinoNYUSYUKO_USE_TEKIYOU
+                .Visible = FK01.gkinoNYUSYUKO_USE_TEKIYOU
             End With
 
             '■Spreadデータの作成
@@ -270,7 +270,7 @@ Partial Public Class StockEntryForm
                     If tmpData.Fld_2.Length = 8 Then
                         ' Only 8-character values are given slashes. Other lengths are shown
                         ' unchanged.
-                        tmpData.Fld_2 = DateFormatter.ToYMDFormat(tmpData.Fld_2, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD)
+                        tmpData.Fld_2 = Com06.ToYMDFormat(tmpData.Fld_2, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
                     End If
                     tmpData.Fld_3 = PI_DataLst(i).DENKU_RM
                     tmpData.Fld_4 = PI_DataLst(i).NYUSOUKO_RM

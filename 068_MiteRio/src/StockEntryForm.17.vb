@@ -2,7 +2,7 @@ Option Strict On
 Option Explicit On
 
 Partial Public Class StockEntryForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
 #Region "一覧表データ設定"
     ''' <summary>
@@ -12,7 +12,7 @@ Partial Public Class StockEntryForm
     ''' <param name="PO_ErrMsg">エラーメッセージ</param>
     ''' <returns>0:正常 -255:異常</returns>
     ''' <remarks></remarks>
-    Private Function SetSpdFromList(ByVal PI_Bd As List(Of InboundOutboundRecords.DetailRecord),
+    Private Function SetSpdFromList(ByVal PI_Bd As List(Of CLS_D41_Nsk.gtypNskBd),
                                      ByRef PO_ErrMsg As String) As Integer
         Dim nRtn As Integer = -255                                    '関数戻り値
         Dim nRow As Integer                                             'データの行

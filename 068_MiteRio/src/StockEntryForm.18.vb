@@ -3,7 +3,7 @@ Imports FarPoint.Win.Spread.CellType
 
 
 Partial Public Class StockEntryForm
-	Inherits BaseEntryForm
+	Inherits FRM_COM01_001
 
 	'SPREAD情報
 
@@ -53,7 +53,7 @@ Partial Public Class StockEntryForm
 				Else
 
 					'--- 背景色 & セル編集可否
-					spd1_Main.Cells(PI_FirstRow, .Fld(0).Retu + 1, PI_FirstRow + .DanSuu - 1, .ColCnt_Dsp - 1).BackColor = ControlDefaults.lockedBackColor		' .Fld(0)--> 仮登録フラグ
+					spd1_Main.Cells(PI_FirstRow, .Fld(0).Retu + 1, PI_FirstRow + .DanSuu - 1, .ColCnt_Dsp - 1).BackColor = CtlDef.lockedBackColor		' .Fld(0)--> 仮登録フラグ
 
 					' Runs after the colour reset, so its per-cell settings take precedence.
 					SpdSetCellState_OneLine(PI_FirstRow)
@@ -105,13 +105,13 @@ Partial Public Class StockEntryForm
 			Dim strTankaKbn As String = ""
 			Dim decKei As Decimal = 0D
 
-			Dim eSur_Keta As FkDefinitions.genmJurKeiFl = FkDefinitions.genmJurKeiFl.NotNeed
+			Dim eSur_Keta As FKDef.genmJurKeiFl = FKDef.genmJurKeiFl.NotNeed
 
 			'20140220 数量・重量端数処理
 			Dim decHasuSuryou_Shiyou As Decimal = 0
-			Dim eHasuSuryou As FkDefinitions.InventoryNeedFlag
-			Dim eKngHsuFl As FkDefinitions.genmKngHsuFl
-			Dim eJurHsuFl As FkDefinitions.genmJurHsuFl
+			Dim eHasuSuryou As FKDef.genmZaikoYouhi
+			Dim eKngHsuFl As FKDef.genmKngHsuFl
+			Dim eJurHsuFl As FKDef.genmJurHsuFl
 
 			With m_SpdInfo
 
@@ -119,7 +119,7 @@ Partial Public Class StockEntryForm
 
 				'--- 取引内容の情報
 				strDenkuCD = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(31).Dan, .Fld(31).Retu)
-				intDenkuIdx = DenkuLookup.FK07_GetDenkuIdx(m_Denku, strDenkuCD)
+				intDenkuIdx = FK07.FK07_GetDenkuIdx(m_Denku, strDenkuCD)
 
 				strTNaiyoCD = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(4).Dan, .Fld(4).Retu)
 
@@ -223,19 +223,19 @@ Partial Public Class StockEntryForm
 						SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(27).Dan, .Fld(27).Retu, "")
 						SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(33).Dan, .Fld(33).Retu, 0)
 
-						eSur_Keta = FkDefinitions.genmJurKeiFl.NotNeed
+						eSur_Keta = FKDef.genmJurKeiFl.NotNeed
 						SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(52).Dan, .Fld(52).Retu, eSur_Keta)
 						decHasuSuryou_Shiyou = 0
 						SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(11).Dan, .Fld(11).Retu, decHasuSuryou_Shiyou)
 						SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(34).Dan, .Fld(34).Retu, "")
 
-						eJurHsuFl = FkDefinitions.genmJurHsuFl.MarumeJis
+						eJurHsuFl = FKDef.genmJurHsuFl.MarumeJis
 						SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(49).Dan, .Fld(49).Retu, eJurHsuFl)
-						eHasuSuryou = FkDefinitions.InventoryNeedFlag.NotNeed
+						eHasuSuryou = FKDef.genmZaikoYouhi.NotNeed
 						SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(35).Dan, .Fld(35).Retu, eHasuSuryou)
 						SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(36).Dan, .Fld(36).Retu, 0)
 						SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(37).Dan, .Fld(37).Retu, 0)
-						eKngHsuFl = FkDefinitions.genmKngHsuFl.Down
+						eKngHsuFl = FKDef.genmKngHsuFl.Down
 						SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(38).Dan, .Fld(38).Retu, eKngHsuFl)
 						SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(39).Dan, .Fld(39).Retu, 0)
 						SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(40).Dan, .Fld(40).Retu, 0)

@@ -1,7 +1,7 @@
 Imports FarPoint.Win.Spread
 
 Partial Public Class StockEntryForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
     '入出庫権限---------------------------------------
 
@@ -11,7 +11,7 @@ Partial Public Class StockEntryForm
     '処理             : グリッドでの品名入力処理
     '**********************************************************************************
     Private Sub SpdInput_On_HinCd_Input(ByVal PI_FirstRow As Integer, _
-                                         ByVal PI_HinStruct As ItemMasterRecords.gtypHin_Rec, _
+                                         ByVal PI_HinStruct As FK02.gtypHin_Rec, _
                                          Optional ByVal PI_RefreshTotal As Boolean = True)
 
         ' An empty wkMsg means no error occurred, so no message is shown.
@@ -108,7 +108,7 @@ Partial Public Class StockEntryForm
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(21).Dan, .Fld(21).Retu, 0D)
 
                 '電区712は前行の値を引き継ぐ
-                If AppCore.gkinoNYUSYUKO_USE_JYUNOMEISAI AndAlso wkDenku = "712" AndAlso PI_FirstRow > 0 AndAlso wkSyoriKbn = 0 Then
+                If FK01.gkinoNYUSYUKO_USE_JYUNOMEISAI AndAlso wkDenku = "712" AndAlso PI_FirstRow > 0 AndAlso wkSyoriKbn = 0 Then
                     ' The block runs only when the row's move number is still 0, so a move
                     ' number already on this row is never replaced by the one above.
                     Dim wkPrevRow As Integer
@@ -156,9 +156,9 @@ Partial Public Class StockEntryForm
                 '事業所
                 SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(34).Dan, .Fld(34).Retu, Trim(PI_HinStruct.JIGYOU_CD))
                 '重量計算方法
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(49).Dan, .Fld(49).Retu, CType(PI_HinStruct.JUR_HSU_FL, SharedDefinitions.genmJurHsuFl))
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(49).Dan, .Fld(49).Retu, CType(PI_HinStruct.JUR_HSU_FL, FKDef.genmJurHsuFl))
                 'lot送り
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(48).Dan, .Fld(48).Retu, CType(PI_HinStruct.LOT_FL, SharedDefinitions.genmLotFl))
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(48).Dan, .Fld(48).Retu, CType(PI_HinStruct.LOT_FL, FKDef.genmLotFl))
                 '在庫要否
                 SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(35).Dan, .Fld(35).Retu, PI_HinStruct.ZAIKO_YOUHI)
 
@@ -182,7 +182,7 @@ Partial Public Class StockEntryForm
 
                 '単価
                 Select Case PI_HinStruct.GENKA_HOU
-                    Case SharedDefinitions.genmGenkaHou.StandardCost
+                    Case FKDef.genmGenkaHou.StandardCost
                         '「K」のときは重量
                         If PI_HinStruct.G_TANKA_KBN = "K" Then
                             ' For standard cost, "K" takes the weight price without cost; any
@@ -191,7 +191,7 @@ Partial Public Class StockEntryForm
                         Else
                             wkTanka = wkSurHkgTnk
                         End If
-                    Case SharedDefinitions.genmGenkaHou.Lot
+                    Case FKDef.genmGenkaHou.Lot
                         ' For lot costing the unit cost stays 0 here.
                         wkTanka = 0
                     Case Else

@@ -1,5 +1,5 @@
 Partial Class StockEntryForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' VB allows RaiseEvent only inside the declaring class, so this public wrapper lets other code

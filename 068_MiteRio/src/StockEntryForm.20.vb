@@ -2,7 +2,7 @@ Imports System.Data.SqlClient
 Imports GrapeCity.Win.Editors
 
 Partial Public Class StockEntryForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
 #Region "定数宣言"
     '******************************************************************************

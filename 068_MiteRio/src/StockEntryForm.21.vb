@@ -1,5 +1,5 @@
 Partial Public Class StockEntryForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
 #Region "定数宣言"
 
@@ -26,8 +26,8 @@ Partial Public Class StockEntryForm
         Dim WW_SUNPOU_2 As Decimal
         Dim WW_SUNPOU_3 As Decimal
         Dim WW_SUNPOU_4 As Decimal
-        Dim WW_JUR_KEI_FL As SharedDefinitions.genmJurKeiFl
-        Dim WW_LOT_FL As SharedDefinitions.genmLotFl
+        Dim WW_JUR_KEI_FL As FKDef.genmJurKeiFl
+        Dim WW_LOT_FL As FKDef.genmLotFl
         Dim WW_RtCode As Integer
         Dim WW_TANI_JUR As Decimal
         Dim WW_KEISU_JUR As Decimal
@@ -47,8 +47,8 @@ Partial Public Class StockEntryForm
             WW_KEISU_JUR = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(50).Dan, m_SpdInfo.Fld(50).Retu)
             WW_JUR_GENTANKA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(51).Dan, m_SpdInfo.Fld(51).Retu)
             WW_TANI_JUR = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(11).Dan, m_SpdInfo.Fld(11).Retu)
-            WW_JUR_KEI_FL = CType(SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(52).Dan, m_SpdInfo.Fld(52).Retu), SharedDefinitions.genmJurKeiFl)
-            WW_LOT_FL = CType(SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(48).Dan, m_SpdInfo.Fld(48).Retu), SharedDefinitions.genmLotFl)
+            WW_JUR_KEI_FL = CType(SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(52).Dan, m_SpdInfo.Fld(52).Retu), FKDef.genmJurKeiFl)
+            WW_LOT_FL = CType(SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(48).Dan, m_SpdInfo.Fld(48).Retu), FKDef.genmLotFl)
             WW_SUNPOU_1 = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(7).Dan, m_SpdInfo.Fld(7).Retu)
             WW_SUNPOU_2 = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(8).Dan, m_SpdInfo.Fld(8).Retu)
             WW_SUNPOU_3 = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(9).Dan, m_SpdInfo.Fld(9).Retu)
@@ -88,9 +88,9 @@ Partial Public Class StockEntryForm
                         If WW_RtCode = 0 Then
 
                             '品名の取得
-                            WW_RtCode = ItemMasterRecords.FK02_Search_Hin(m_MeisaiInput_LotNo.HIN_CD, False, ItemMasterRecords.UsageKind.SiyoOn, "", "", "", 0, -1, 1, 0, 0, 0, 0)
+                            WW_RtCode = FK02.FK02_Search_Hin(m_MeisaiInput_LotNo.HIN_CD, False, FK02.FK02Siyokbn.SiyoOn, "", "", "", 0, -1, 1, 0, 0, 0, 0)
                             If WW_RtCode = 0 Then
-                                m_MeisaiInput_Hin = ItemMasterRecords.gusrFK02_Hin
+                                m_MeisaiInput_Hin = FK02.gusrFK02_Hin
                                 SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(4).Dan, m_SpdInfo.Fld(4).Retu, m_MeisaiInput_Hin.HIN_CD, False)
                                 Call SpdInput_On_HinCd_Input(PI_FirstRow, m_MeisaiInput_Hin, True)
                                 ' These values are read again after SpdInput_On_HinCd_Input has
@@ -101,8 +101,8 @@ Partial Public Class StockEntryForm
                                 WW_KEISU_JUR = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(50).Dan, m_SpdInfo.Fld(50).Retu)
                                 WW_JUR_GENTANKA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(51).Dan, m_SpdInfo.Fld(51).Retu)
                                 WW_TANI_JUR = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(11).Dan, m_SpdInfo.Fld(11).Retu)
-                                WW_JUR_KEI_FL = CType(SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(52).Dan, m_SpdInfo.Fld(52).Retu), SharedDefinitions.genmJurKeiFl)
-                                WW_LOT_FL = CType(SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(48).Dan, m_SpdInfo.Fld(48).Retu), SharedDefinitions.genmLotFl)
+                                WW_JUR_KEI_FL = CType(SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(52).Dan, m_SpdInfo.Fld(52).Retu), FKDef.genmJurKeiFl)
+                                WW_LOT_FL = CType(SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(48).Dan, m_SpdInfo.Fld(48).Retu), FKDef.genmLotFl)
                             Else
                                 m_MeisaiInput_Hin.Initialize()
                                 SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(4).Dan, m_SpdInfo.Fld(4).Retu, "", False)
@@ -163,17 +163,17 @@ Partial Public Class StockEntryForm
                                 txtEditorStr_Cd.Text = m_MeisaiInput_LotNo.LOT_NO
                                 txtEditorStr_Cd.Modified = True
 
-                                WW_RtCode = ItemMasterRecords.FK02_Search_Hin(m_MeisaiInput_LotNo.HIN_CD, False, ItemMasterRecords.UsageKind.SiyoOn, "", "", "", 0, -1, 1, 0, 0, 0, 0)
+                                WW_RtCode = FK02.FK02_Search_Hin(m_MeisaiInput_LotNo.HIN_CD, False, FK02.FK02Siyokbn.SiyoOn, "", "", "", 0, -1, 1, 0, 0, 0, 0)
                                 If WW_RtCode = 0 Then
-                                    m_MeisaiInput_Hin = ItemMasterRecords.gusrFK02_Hin
+                                    m_MeisaiInput_Hin = FK02.gusrFK02_Hin
                                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(4).Dan, m_SpdInfo.Fld(4).Retu, m_MeisaiInput_Hin.HIN_CD, False)
                                     Call SpdInput_On_HinCd_Input(PI_FirstRow, m_MeisaiInput_Hin, True)
                                     WW_MATERIAL_FLG = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(14).Dan, m_SpdInfo.Fld(14).Retu)
                                     WW_KEISU_JUR = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(50).Dan, m_SpdInfo.Fld(50).Retu)
                                     WW_JUR_GENTANKA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(51).Dan, m_SpdInfo.Fld(51).Retu)
                                     WW_TANI_JUR = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(11).Dan, m_SpdInfo.Fld(11).Retu)
-                                    WW_JUR_KEI_FL = CType(SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(52).Dan, m_SpdInfo.Fld(52).Retu), SharedDefinitions.genmJurKeiFl)
-                                    WW_LOT_FL = CType(SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(48).Dan, m_SpdInfo.Fld(48).Retu), SharedDefinitions.genmLotFl)
+                                    WW_JUR_KEI_FL = CType(SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(52).Dan, m_SpdInfo.Fld(52).Retu), FKDef.genmJurKeiFl)
+                                    WW_LOT_FL = CType(SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(48).Dan, m_SpdInfo.Fld(48).Retu), FKDef.genmLotFl)
                                 Else
                                     m_MeisaiInput_Hin.Initialize()
                                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(4).Dan, m_SpdInfo.Fld(4).Retu, "", False)
@@ -252,29 +252,29 @@ Partial Public Class StockEntryForm
         Dim WW_JUR_SU As Decimal
         Dim WW_SUNPOU_4 As Decimal
         Dim WW_TANI_JUR As Decimal
-        Dim WW_JUR_KEI_FL As SharedDefinitions.genmJurKeiFl
-        Dim WW_JUR_HSU_FL As SharedDefinitions.genmJurHsuFl
+        Dim WW_JUR_KEI_FL As FKDef.genmJurKeiFl
+        Dim WW_JUR_HSU_FL As FKDef.genmJurHsuFl
         Dim WW_IsUpd As Boolean
 
         WW_ERR_MES = ""
         WW_IsUpd = False
         ' NotNeed is the default, so nothing is recalculated unless Fld(52) says otherwise.
-        WW_JUR_KEI_FL = SharedDefinitions.genmJurKeiFl.NotNeed
+        WW_JUR_KEI_FL = FKDef.genmJurKeiFl.NotNeed
 
         Try
             WW_HON_SU = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(15).Dan, m_SpdInfo.Fld(15).Retu)
             WW_JUR_SU = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(17).Dan, m_SpdInfo.Fld(17).Retu)
-            WW_JUR_KEI_FL = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(52).Dan, m_SpdInfo.Fld(52).Retu), SharedDefinitions.genmJurKeiFl)
+            WW_JUR_KEI_FL = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(52).Dan, m_SpdInfo.Fld(52).Retu), FKDef.genmJurKeiFl)
 
             WW_TANI_JUR = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(11).Dan, m_SpdInfo.Fld(11).Retu)
             WW_SUNPOU_4 = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(10).Dan, m_SpdInfo.Fld(10).Retu)
-            WW_JUR_HSU_FL = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(49).Dan, m_SpdInfo.Fld(49).Retu), SharedDefinitions.genmJurHsuFl)
+            WW_JUR_HSU_FL = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(49).Dan, m_SpdInfo.Fld(49).Retu), FKDef.genmJurHsuFl)
 
-            If WW_JUR_KEI_FL <> SharedDefinitions.genmJurKeiFl.NotNeed Then
+            If WW_JUR_KEI_FL <> FKDef.genmJurKeiFl.NotNeed Then
                 AutoCalc_Jur(WW_JUR_KEI_FL, WW_TANI_JUR, WW_SUNPOU_4, WW_HON_SU, WW_JUR_HSU_FL, WW_JUR_SU)
             End If
 
-            If WW_JUR_KEI_FL <> SharedDefinitions.genmJurKeiFl.NotNeed Then
+            If WW_JUR_KEI_FL <> FKDef.genmJurKeiFl.NotNeed Then
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(17).Dan, m_SpdInfo.Fld(17).Retu, WW_JUR_SU, WW_IsUpd)
                 ' SpdInput_On_Jur runs only when WW_IsUpd comes back True from the write. An
                 ' unchanged weight does not cascade further.

@@ -5,11 +5,11 @@ Imports System.Runtime.InteropServices
 Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
 Imports FarPoint.CalcEngine
-Imports MiteRio.SharedDefinitions
+Imports MiteRio.FKDef
 Imports FarPoint.Win
 
 Partial Public Class StockEntryForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
     '伝区情報
 
@@ -300,7 +300,7 @@ Partial Public Class StockEntryForm
                 '伝区
                 Dim strDenKbn As String = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(31).Dan, .Fld(31).Retu)
                 ' The index found here is used to read TANKA_FUGO for the price sign below.
-                Dim intDenkuIdx As Integer = DenkuLookup.FK07_GetDenkuIdx(m_Denku, strDenKbn)
+                Dim intDenkuIdx As Integer = FK07.FK07_GetDenkuIdx(m_Denku, strDenKbn)
 
                 '数量
                 Dim decSuryo As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu)
@@ -341,7 +341,7 @@ Partial Public Class StockEntryForm
                     Case genmGenkaHou.Lot   'ロット指定
                         ' A non-zero result falls back to the standard costs. If the call leaves
                         ' text in strErrMsg, the Finally block still shows it after the fallback.
-                        If LotSelection.GetLotTnk(intPst_LotNo, decLotTanka, decLotJurTanka, strErrMsg) <> 0 Then
+                        If FK13Lot.GetLotTnk(intPst_LotNo, decLotTanka, decLotJurTanka, strErrMsg) <> 0 Then
                             decLotTanka = decGTanka_H
                             decLotJurTanka = decGTankaJur_H
                         End If

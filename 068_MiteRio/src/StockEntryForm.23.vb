@@ -8,7 +8,7 @@ Imports FarPoint.Win.Themes
 Imports FarPoint.Win
 
 Partial Public Class StockEntryForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
 
 #Region "定数定義"
@@ -32,7 +32,7 @@ Partial Public Class StockEntryForm
         Try
 
             Dim wDataSyu As String                  'データ種類
-            Dim wlotFlg As SharedDefinitions.genmLotFl              'ＬＯＴフラグ
+            Dim wlotFlg As FKDef.genmLotFl              'ＬＯＴフラグ
             Dim wLOTITEM As String
             Dim wGs01itm As Integer
             Dim wGs02itm As Integer
@@ -43,40 +43,40 @@ Partial Public Class StockEntryForm
             ' Each field of one entry sits at row PI_FirstRow + Dan and column Retu.
             ' PI_FirstRow must therefore be the first sheet row of an entry, not any row
             ' inside it.
-            wDataSyu = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Data_Syu).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Data_Syu).Retu)
-            wLOTITEM = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Hin_Code).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Hin_Code).Retu)
+            wDataSyu = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.DENKU_CD).Dan, m_SpdInfo.Fld(FieldId.DENKU_CD).Retu)
+            wLOTITEM = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.HIN_CD).Dan, m_SpdInfo.Fld(FieldId.HIN_CD).Retu)
             ' The integer cell value is converted straight into the lot flag enum, which
             ' Option Strict Off allows.
-            wlotFlg = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_lotFl).Dan, m_SpdInfo.Fld(gSpdColDef.Col_lotFl).Retu)
-            wGs01itm = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Gs01).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Gs01).Retu)
-            wGs02itm = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Gs02).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Gs02).Retu)
-            wGs03itm = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Gs03).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Gs03).Retu)
-            wGs04itm = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Gs04).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Gs04).Retu)
-            wGs05itm = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Gs05).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Gs05).Retu)
+            wlotFlg = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.Hin_LOT_FL).Dan, m_SpdInfo.Fld(FieldId.Hin_LOT_FL).Retu)
+            wGs01itm = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.LotUriCnt).Dan, m_SpdInfo.Fld(FieldId.LotUriCnt).Retu)
+            wGs02itm = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.LotNskCnt).Dan, m_SpdInfo.Fld(FieldId.LotNskCnt).Retu)
+            wGs03itm = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.LotCutCnt).Dan, m_SpdInfo.Fld(FieldId.LotCutCnt).Retu)
+            wGs04itm = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.LotPrdCnt).Dan, m_SpdInfo.Fld(FieldId.LotPrdCnt).Retu)
+            wGs05itm = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.LotMacCnt).Dan, m_SpdInfo.Fld(FieldId.LotMacCnt).Retu)
 
             ' データ種類
             If wDataSyu = "713" Then
-                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Biko).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Biko).Retu, False, Nothing)
+                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.BIKOU).Dan, m_SpdInfo.Fld(FieldId.BIKOU).Retu, False, Nothing)
             Else
                 ' Remarks are editable only when the five quantities add up to 0. The test
                 ' uses the total, not each value: 0,0,0,0,0 opens the cell, while 1,0,0,0,0
                 ' (total 1) locks it.
                 If wGs01itm + wGs02itm + wGs03itm + wGs04itm + wGs05itm = 0 Then
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Biko).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Biko).Retu, True, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.BIKOU).Dan, m_SpdInfo.Fld(FieldId.BIKOU).Retu, True, Nothing)
                 Else
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Biko).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Biko).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.BIKOU).Dan, m_SpdInfo.Fld(FieldId.BIKOU).Retu, False, Nothing)
                 End If
 
             End If
 
             '１． ﾛｯﾄNO
-            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Lot_No).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Lot_No).Retu, True, Nothing)
+            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.LOT_NO).Dan, m_SpdInfo.Fld(FieldId.LOT_NO).Retu, True, Nothing)
 
             '入出庫区分
-            spd1_Main.Cells(PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Nyusyuko_Kbn_Nm).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Nyusyuko_Kbn_Nm).Retu).Locked = False
+            spd1_Main.Cells(PI_FirstRow + m_SpdInfo.Fld(FieldId.DENKU_RM).Dan, m_SpdInfo.Fld(FieldId.DENKU_RM).Retu).Locked = False
             ' This column is made editable for every data type, whether or not an item code is
             ' entered.
-            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Nyusyuko_Kbn_Nm).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Nyusyuko_Kbn_Nm).Retu, True, Nothing)
+            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.DENKU_RM).Dan, m_SpdInfo.Fld(FieldId.DENKU_RM).Retu, True, Nothing)
 
             '品コード未入力の場合
             If Trim(wLOTITEM) = "" Then
@@ -84,136 +84,136 @@ Partial Public Class StockEntryForm
                 ' Reached when the item code is blank or only spaces, because of the Trim
                 ' above.
                 If wDataSyu = "711" OrElse wDataSyu = "712" OrElse wDataSyu = "710" Then
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Hin_Code).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Hin_Code).Retu, True, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Ninusi_Cd).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Ninusi_Cd).Retu, False, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Zaiko_Hinsitu).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Zaiko_Hinsitu).Retu, False, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Lot_Flg_Nm).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Lot_Flg_Nm).Retu, True, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.HIN_CD).Dan, m_SpdInfo.Fld(FieldId.HIN_CD).Retu, True, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.HIN_NM1).Dan, m_SpdInfo.Fld(FieldId.HIN_NM1).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.KIKAKU).Dan, m_SpdInfo.Fld(FieldId.KIKAKU).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.LOT_NO).Dan, m_SpdInfo.Fld(FieldId.LOT_NO).Retu, True, Nothing)
 
                 ElseIf wDataSyu = "713" Then
                     ' For 713 only the lot flag is set here. Item code, shipper and stock
                     ' quality keep whatever state they already had.
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Lot_Flg_Nm).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Lot_Flg_Nm).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.LOT_NO).Dan, m_SpdInfo.Fld(FieldId.LOT_NO).Retu, False, Nothing)
                 Else
                     ' Any other data type, including 790, locks the item code and opens
                     ' shipper and stock quality.
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Hin_Code).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Hin_Code).Retu, False, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Ninusi_Cd).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Ninusi_Cd).Retu, True, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Zaiko_Hinsitu).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Zaiko_Hinsitu).Retu, True, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Lot_Flg_Nm).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Lot_Flg_Nm).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.HIN_CD).Dan, m_SpdInfo.Fld(FieldId.HIN_CD).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.HIN_NM1).Dan, m_SpdInfo.Fld(FieldId.HIN_NM1).Retu, True, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.KIKAKU).Dan, m_SpdInfo.Fld(FieldId.KIKAKU).Retu, True, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.LOT_NO).Dan, m_SpdInfo.Fld(FieldId.LOT_NO).Retu, False, Nothing)
                 End If
 
                 ' With no item code, every column below is locked whatever the data type. Only
                 ' the item-code branch further down opens them again.
-                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Location).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Location).Retu, False, Nothing)
-                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Sihn_Su).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Sihn_Su).Retu, False, Nothing)
-                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Tana_Su).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Tana_Su).Retu, False, Nothing)
-                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Genroutu).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Genroutu).Retu, False, Nothing)
-                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Haikitou_sagyosu).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Haikitou_sagyosu).Retu, False, Nothing)
-                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Jizenshiji_Tanto_Cd).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Jizenshiji_Tanto_Cd).Retu, False, Nothing)
-                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Pick_Sijisya_Cd).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Pick_Sijisya_Cd).Retu, False, Nothing)
-                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Tyo_Nhsk_Cd).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Tyo_Nhsk_Cd).Retu, False, Nothing)
-                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Fkjn).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Fkjn).Retu, False, Nothing)
-                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Uhr_Kbn_Nm).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Uhr_Kbn_Nm).Retu, False, Nothing)
-                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Siz_Irisuu).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Siz_Irisuu).Retu, False, Nothing)
-                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Siz_Shohin_Nm).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Siz_Shohin_Nm).Retu, False, Nothing)
-                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Game_Su).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Game_Su).Retu, False, Nothing)
-                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Marksaiyo_Nm).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Marksaiyo_Nm).Retu, False, Nothing)
-                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Suuryo_Tani_Nm).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Suuryo_Tani_Nm).Retu, False, Nothing)
+                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.SOUKO_CD).Dan, m_SpdInfo.Fld(FieldId.SOUKO_CD).Retu, False, Nothing)
+                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.INSU).Dan, m_SpdInfo.Fld(FieldId.INSU).Retu, False, Nothing)
+                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.JUR).Dan, m_SpdInfo.Fld(FieldId.JUR).Retu, False, Nothing)
+                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.NAGASA).Dan, m_SpdInfo.Fld(FieldId.NAGASA).Retu, False, Nothing)
+                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.SUR).Dan, m_SpdInfo.Fld(FieldId.SUR).Retu, False, Nothing)
+                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.SUNPOU_1).Dan, m_SpdInfo.Fld(FieldId.SUNPOU_1).Retu, False, Nothing)
+                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.SUNPOU_2).Dan, m_SpdInfo.Fld(FieldId.SUNPOU_2).Retu, False, Nothing)
+                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.SUNPOU_3).Dan, m_SpdInfo.Fld(FieldId.SUNPOU_3).Retu, False, Nothing)
+                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.SUNPOU_4).Dan, m_SpdInfo.Fld(FieldId.SUNPOU_4).Retu, False, Nothing)
+                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.G_TANKA_KBN).Dan, m_SpdInfo.Fld(FieldId.G_TANKA_KBN).Retu, False, Nothing)
+                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.TANKA).Dan, m_SpdInfo.Fld(FieldId.TANKA).Retu, False, Nothing)
+                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.KIN).Dan, m_SpdInfo.Fld(FieldId.KIN).Retu, False, Nothing)
+                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.JYU_NO).Dan, m_SpdInfo.Fld(FieldId.JYU_NO).Retu, False, Nothing)
+                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.MILL_NO).Dan, m_SpdInfo.Fld(FieldId.MILL_NO).Retu, False, Nothing)
+                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.SUR_TANI_NM).Dan, m_SpdInfo.Fld(FieldId.SUR_TANI_NM).Retu, False, Nothing)
 
             Else
                 ' Once an item code is entered, 713 and 790 always lock the item code and
                 ' quantity columns.
                 If wDataSyu = "713" OrElse wDataSyu = "790" Then
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Hin_Code).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Hin_Code).Retu, False, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Sihn_Su).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Sihn_Su).Retu, False, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Tana_Su).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Tana_Su).Retu, False, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Genroutu).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Genroutu).Retu, False, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Haikitou_sagyosu).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Haikitou_sagyosu).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.HIN_CD).Dan, m_SpdInfo.Fld(FieldId.HIN_CD).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.INSU).Dan, m_SpdInfo.Fld(FieldId.INSU).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.JUR).Dan, m_SpdInfo.Fld(FieldId.JUR).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.NAGASA).Dan, m_SpdInfo.Fld(FieldId.NAGASA).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.SUR).Dan, m_SpdInfo.Fld(FieldId.SUR).Retu, False, Nothing)
                 ElseIf wDataSyu = "710" OrElse wDataSyu = "711" OrElse wDataSyu = "712" Then
                     '在庫数０の場合のみ編集可
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Hin_Code).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Hin_Code).Retu, wGs01itm + wGs02itm + wGs03itm + wGs04itm + wGs05itm = 0, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.HIN_CD).Dan, m_SpdInfo.Fld(FieldId.HIN_CD).Retu, wGs01itm + wGs02itm + wGs03itm + wGs04itm + wGs05itm = 0, Nothing)
                     ' For 710 to 712, item code and these quantity columns stay open only
                     ' while the total of the five quantities is 0. Other data types do not
                     ' touch these cells here, so they keep their earlier state.
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Sihn_Su).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Sihn_Su).Retu, wGs01itm + wGs02itm + wGs03itm + wGs04itm + wGs05itm = 0, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Tana_Su).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Tana_Su).Retu, wGs01itm + wGs02itm + wGs03itm + wGs04itm + wGs05itm = 0, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Genroutu).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Genroutu).Retu, wGs01itm + wGs02itm + wGs03itm + wGs04itm + wGs05itm = 0, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Haikitou_sagyosu).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Haikitou_sagyosu).Retu, wGs01itm + wGs02itm + wGs03itm + wGs04itm + wGs05itm = 0, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.INSU).Dan, m_SpdInfo.Fld(FieldId.INSU).Retu, wGs01itm + wGs02itm + wGs03itm + wGs04itm + wGs05itm = 0, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.JUR).Dan, m_SpdInfo.Fld(FieldId.JUR).Retu, wGs01itm + wGs02itm + wGs03itm + wGs04itm + wGs05itm = 0, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.NAGASA).Dan, m_SpdInfo.Fld(FieldId.NAGASA).Retu, wGs01itm + wGs02itm + wGs03itm + wGs04itm + wGs05itm = 0, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.SUR).Dan, m_SpdInfo.Fld(FieldId.SUR).Retu, wGs01itm + wGs02itm + wGs03itm + wGs04itm + wGs05itm = 0, Nothing)
                 End If
 
                 ' For 713 only the lot flag is locked here. Loto_Mi is not set for 713 in this
                 ' branch and keeps its earlier state.
                 If wDataSyu = "713" Then
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Lot_Flg_Nm).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Lot_Flg_Nm).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.LOT_NO).Dan, m_SpdInfo.Fld(FieldId.LOT_NO).Retu, False, Nothing)
                 ElseIf wDataSyu = "711" Then
                     'ロット品 かつ 在庫数０
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Lot_Flg_Nm).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Lot_Flg_Nm).Retu, wlotFlg = SharedDefinitions.genmLotFl.LOT AndAlso wGs01itm + wGs02itm + wGs03itm + wGs04itm + wGs05itm = 0, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.LOT_NO).Dan, m_SpdInfo.Fld(FieldId.LOT_NO).Retu, wlotFlg = FKDef.genmLotFl.LOT AndAlso wGs01itm + wGs02itm + wGs03itm + wGs04itm + wGs05itm = 0, Nothing)
                     ' A Normal item opens this cell at any stock. A LOT item opens it only at
                     ' total 0, so LOT with a total of 5 stays locked.
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Loto_Mi).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Loto_Mi).Retu, (wlotFlg = SharedDefinitions.genmLotFl.Normal) Or (wlotFlg = SharedDefinitions.genmLotFl.LOT AndAlso wGs01itm + wGs02itm + wGs03itm + wGs04itm + wGs05itm = 0), Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.TANI_JUR).Dan, m_SpdInfo.Fld(FieldId.TANI_JUR).Retu, (wlotFlg = FKDef.genmLotFl.Normal) Or (wlotFlg = FKDef.genmLotFl.LOT AndAlso wGs01itm + wGs02itm + wGs03itm + wGs04itm + wGs05itm = 0), Nothing)
                 Else
                     ' The lot flag opens only for LOT items, and Loto_Mi is always opened. For
                     ' data types outside 710 to 713, both are set to locked again in the last
                     ' block below.
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Lot_Flg_Nm).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Lot_Flg_Nm).Retu, wlotFlg = SharedDefinitions.genmLotFl.LOT, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Loto_Mi).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Loto_Mi).Retu, True, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.LOT_NO).Dan, m_SpdInfo.Fld(FieldId.LOT_NO).Retu, wlotFlg = FKDef.genmLotFl.LOT, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.TANI_JUR).Dan, m_SpdInfo.Fld(FieldId.TANI_JUR).Retu, True, Nothing)
                 End If
 
                 '710,711,712,713
                 If wDataSyu = "710" OrElse wDataSyu = "711" OrElse wDataSyu = "712" OrElse wDataSyu = "713" Then
                     ' All of 710 to 713 open the shared detail columns. The type checks below
                     ' then adjust the few columns that differ.
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Location).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Location).Retu, True, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Ninusi_Cd).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Ninusi_Cd).Retu, True, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Zaiko_Hinsitu).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Zaiko_Hinsitu).Retu, True, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Jizenshiji_Tanto_Cd).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Jizenshiji_Tanto_Cd).Retu, True, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Pick_Sijisya_Cd).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Pick_Sijisya_Cd).Retu, True, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Tyo_Nhsk_Cd).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Tyo_Nhsk_Cd).Retu, True, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Fkjn).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Fkjn).Retu, True, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Uhr_Kbn_Nm).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Uhr_Kbn_Nm).Retu, True, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.SOUKO_CD).Dan, m_SpdInfo.Fld(FieldId.SOUKO_CD).Retu, True, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.HIN_NM1).Dan, m_SpdInfo.Fld(FieldId.HIN_NM1).Retu, True, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.KIKAKU).Dan, m_SpdInfo.Fld(FieldId.KIKAKU).Retu, True, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.SUNPOU_1).Dan, m_SpdInfo.Fld(FieldId.SUNPOU_1).Retu, True, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.SUNPOU_2).Dan, m_SpdInfo.Fld(FieldId.SUNPOU_2).Retu, True, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.SUNPOU_3).Dan, m_SpdInfo.Fld(FieldId.SUNPOU_3).Retu, True, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.SUNPOU_4).Dan, m_SpdInfo.Fld(FieldId.SUNPOU_4).Retu, True, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.G_TANKA_KBN).Dan, m_SpdInfo.Fld(FieldId.G_TANKA_KBN).Retu, True, Nothing)
 
                     'データ種類 = 710 の場合、編集不可とする
                     If wDataSyu = "710" Then
-                        SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Siz_Irisuu).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Siz_Irisuu).Retu, False, Nothing)
-                        SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Siz_Shohin_Nm).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Siz_Shohin_Nm).Retu, False, Nothing)
+                        SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.TANKA).Dan, m_SpdInfo.Fld(FieldId.TANKA).Retu, False, Nothing)
+                        SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.KIN).Dan, m_SpdInfo.Fld(FieldId.KIN).Retu, False, Nothing)
                     Else
                         'その他の場合
-                        SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Siz_Irisuu).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Siz_Irisuu).Retu, True, Nothing)
-                        SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Siz_Shohin_Nm).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Siz_Shohin_Nm).Retu, True, Nothing)
+                        SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.TANKA).Dan, m_SpdInfo.Fld(FieldId.TANKA).Retu, True, Nothing)
+                        SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.KIN).Dan, m_SpdInfo.Fld(FieldId.KIN).Retu, True, Nothing)
                     End If
 
                     'データ種類 = 712 の場合のみ編集可とする
-                    If wDataSyu = "712" AndAlso AppCore.gkinoNYUSYUKO_USE_JYUNOMEISAI = True Then
-                        ' This needs both data type 712 and the AppCore setting to be on. Any
+                    If wDataSyu = "712" AndAlso FK01.gkinoNYUSYUKO_USE_JYUNOMEISAI = True Then
+                        ' This needs both data type 712 and the FK01 setting to be on. Any
                         ' other combination locks the cell.
-                        SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Game_Su).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Game_Su).Retu, True, Nothing)
+                        SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.JYU_NO).Dan, m_SpdInfo.Fld(FieldId.JYU_NO).Retu, True, Nothing)
                     Else
-                        SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Game_Su).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Game_Su).Retu, False, Nothing)
+                        SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.JYU_NO).Dan, m_SpdInfo.Fld(FieldId.JYU_NO).Retu, False, Nothing)
                     End If
 
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Marksaiyo_Nm).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Marksaiyo_Nm).Retu, True, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.MILL_NO).Dan, m_SpdInfo.Fld(FieldId.MILL_NO).Retu, True, Nothing)
 
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Suuryo_Tani_Nm).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Suuryo_Tani_Nm).Retu, True, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.SUR_TANI_NM).Dan, m_SpdInfo.Fld(FieldId.SUR_TANI_NM).Retu, True, Nothing)
 
                 Else
                     ' Data types outside 710 to 713 (for example 790) leave only shipper and
                     ' stock quality open. This block overwrites the lot flag and Loto_Mi
                     ' states set above, so it must stay after the lot-flag block.
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Ninusi_Cd).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Ninusi_Cd).Retu, True, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Zaiko_Hinsitu).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Zaiko_Hinsitu).Retu, True, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Jizenshiji_Tanto_Cd).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Jizenshiji_Tanto_Cd).Retu, False, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Pick_Sijisya_Cd).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Pick_Sijisya_Cd).Retu, False, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Tyo_Nhsk_Cd).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Tyo_Nhsk_Cd).Retu, False, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Fkjn).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Fkjn).Retu, False, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Uhr_Kbn_Nm).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Uhr_Kbn_Nm).Retu, False, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Siz_Irisuu).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Siz_Irisuu).Retu, False, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Siz_Shohin_Nm).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Siz_Shohin_Nm).Retu, False, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Game_Su).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Game_Su).Retu, False, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Marksaiyo_Nm).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Marksaiyo_Nm).Retu, False, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Suuryo_Tani_Nm).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Suuryo_Tani_Nm).Retu, False, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Location).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Location).Retu, False, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Loto_Mi).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Loto_Mi).Retu, False, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(gSpdColDef.Col_Lot_Flg_Nm).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Lot_Flg_Nm).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.HIN_NM1).Dan, m_SpdInfo.Fld(FieldId.HIN_NM1).Retu, True, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.KIKAKU).Dan, m_SpdInfo.Fld(FieldId.KIKAKU).Retu, True, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.SUNPOU_1).Dan, m_SpdInfo.Fld(FieldId.SUNPOU_1).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.SUNPOU_2).Dan, m_SpdInfo.Fld(FieldId.SUNPOU_2).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.SUNPOU_3).Dan, m_SpdInfo.Fld(FieldId.SUNPOU_3).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.SUNPOU_4).Dan, m_SpdInfo.Fld(FieldId.SUNPOU_4).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.G_TANKA_KBN).Dan, m_SpdInfo.Fld(FieldId.G_TANKA_KBN).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.TANKA).Dan, m_SpdInfo.Fld(FieldId.TANKA).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.KIN).Dan, m_SpdInfo.Fld(FieldId.KIN).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.JYU_NO).Dan, m_SpdInfo.Fld(FieldId.JYU_NO).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.MILL_NO).Dan, m_SpdInfo.Fld(FieldId.MILL_NO).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.SUR_TANI_NM).Dan, m_SpdInfo.Fld(FieldId.SUR_TANI_NM).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.SOUKO_CD).Dan, m_SpdInfo.Fld(FieldId.SOUKO_CD).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.TANI_JUR).Dan, m_SpdInfo.Fld(FieldId.TANI_JUR).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FieldId.LOT_NO).Dan, m_SpdInfo.Fld(FieldId.LOT_NO).Retu, False, Nothing)
                 End If
 
             End If
@@ -269,7 +269,7 @@ Partial Public Class StockEntryForm
 
                 ' A deleted entry gets a blank header and does not advance the count. For
                 ' example, entries 1, 2 (deleted) and 3 show as 1, blank, 2.
-                If SpdComm.GetCellValue_Boolean(spd1_Main, i + m_SpdInfo.Fld(gSpdColDef.Col_Delete_Flg).Dan, m_SpdInfo.Fld(gSpdColDef.Col_Delete_Flg).Retu) = True Then
+                If SpdComm.GetCellValue_Boolean(spd1_Main, i + m_SpdInfo.Fld(FieldId.DelChk).Dan, m_SpdInfo.Fld(FieldId.DelChk).Retu) = True Then
                     spd1_Main.RowHeader.Cells(i, 0).Value = ""
                 Else
                     wEdabn = wEdabn + 1

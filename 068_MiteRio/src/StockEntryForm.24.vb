@@ -5,7 +5,7 @@ Imports FarPoint.Win.Spread.CellType
 Imports FarPoint.Win
 
 Partial Public Class StockEntryForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
 #Region " 定数定義 "
 #End Region
@@ -100,14 +100,14 @@ Partial Public Class StockEntryForm
             Next
 
             With m_BdTotal
-                SetNumericLabelText(lblSurSum, .SUR, AppCore.gstrFmtSurSyosuDisp)
-                SetNumericLabelText(lblJurSum, .JUR, AppCore.gstrFmtJurSyosuDisp)
+                SetNumericLabelText(lblSurSum, .SUR, FK01.gstrFmtSurSyosuDisp)
+                SetNumericLabelText(lblJurSum, .JUR, FK01.gstrFmtJurSyosuDisp)
 
                 ' The second labels are only refreshed on index 4. In other modes they keep their
                 ' previous text.
                 If cboSyoriKbn.SelectedIndex = 4 Then
-                    SetNumericLabelText(lblSurSum2, .SUR_FURI_SYUKKO, AppCore.gstrFmtSurSyosuDisp)
-                    SetNumericLabelText(lblJurSum2, .JUR_FURI_SYUKKO, AppCore.gstrFmtJurSyosuDisp)
+                    SetNumericLabelText(lblSurSum2, .SUR_FURI_SYUKKO, FK01.gstrFmtSurSyosuDisp)
+                    SetNumericLabelText(lblJurSum2, .JUR_FURI_SYUKKO, FK01.gstrFmtJurSyosuDisp)
                 End If
             End With
 
@@ -198,8 +198,8 @@ Partial Public Class StockEntryForm
         Try
             ' The product is rounded through Double, half up, to the configured number of length
             ' decimals.
-            decNagasa = CDec(RoundingUtil.COM07_RoundDecimal(CDbl(PI_TaniNagasa * PI_Insu), _
-             AppCore.gKetaNAGASA_SYOSU_CALC, RoundingUtil.Com07_RoundKbn.UpDown, False))
+            decNagasa = CDec(Com07.COM07_RoundDecimal(CDbl(PI_TaniNagasa * PI_Insu), _
+             FK01.gKetaNAGASA_SYOSU_CALC, Com07.Com07_RoundKbn.UpDown, False))
 
             ' Outside ±9,999,999, the length is reported as an overflow and returned as 0.
             If ((-9999999 <= decNagasa) AndAlso (decNagasa <= 9999999)) = False Then
@@ -248,8 +248,8 @@ Partial Public Class StockEntryForm
                                  ByVal PI_Hijyu As Decimal, _
                                  ByVal PI_Metuke As Decimal, _
                                  ByVal PI_LotRenban As Integer, _
-                                 ByVal PI_JurKeiFl As SharedDefinitions.genmJurKeiFl, _
-                                 ByVal PI_LotFl As SharedDefinitions.genmLotFl, _
+                                 ByVal PI_JurKeiFl As FKDef.genmJurKeiFl, _
+                                 ByVal PI_LotFl As FKDef.genmLotFl, _
                                  ByRef PO_TaniJur As Decimal)
 
         Const FUNCTION_NAME As String = "AutoCalc_TaniJur"
@@ -262,7 +262,7 @@ Partial Public Class StockEntryForm
         Dim dSunpou4 As Decimal = 0
         Dim dHijyu As Decimal = 0
 
-        Dim uLotInfo As LotSelection.gtypeLotInputInfo = Nothing
+        Dim uLotInfo As FK13Lot.gtypeLotInputInfo = Nothing
 
         Try
 
@@ -274,60 +274,60 @@ Partial Public Class StockEntryForm
 
             ' Outside the JIS rounding method no shape is calculated, so the output is 0, even for
             ' Coil and the shapes that otherwise keep the incoming value.
-            If AppCore.gunyMARUME_KEI_HOU = SharedDefinitions.genmMarumeKeiHou.Jis Then
+            If FK01.gunyMARUME_KEI_HOU = FKDef.genmMarumeKeiHou.Jis Then
                 '重量形態別の自動計算項目設定処理
                 Select Case PI_JurKeiFl
 
-                    Case SharedDefinitions.genmJurKeiFl.Kan
+                    Case FKDef.genmJurKeiFl.Kan
 
                         '比重の丸め;小数点以下４位未満はJIS丸め
-                        dHijyu = RoundingUtil.COM07_MarumeEx(dHijyu * 3.1416 / 1000, 4, True)
+                        dHijyu = Com07.COM07_MarumeEx(dHijyu * 3.1416 / 1000, 4, True)
 
-                        decTaniJyuryo = RoundingUtil.COM07_MarumeEx((CDec(RoundingUtil.COM07_MarumeEx((dSunpou1 - dSunpou2) * dSunpou2 * dHijyu, 3, True)) * dSunpou4) / 1000, 3, True)
+                        decTaniJyuryo = Com07.COM07_MarumeEx((CDec(Com07.COM07_MarumeEx((dSunpou1 - dSunpou2) * dSunpou2 * dHijyu, 3, True)) * dSunpou4) / 1000, 3, True)
 
-                    Case SharedDefinitions.genmJurKeiFl.Maru
+                    Case FKDef.genmJurKeiFl.Maru
 
                         '比重の丸め;小数点以下４位未満はJIS丸め
-                        dHijyu = RoundingUtil.COM07_MarumeEx(dHijyu * 3.1416 / 1000, 4, True)
+                        dHijyu = Com07.COM07_MarumeEx(dHijyu * 3.1416 / 1000, 4, True)
 
-                        decTaniJyuryo = RoundingUtil.COM07_MarumeEx((CDec(RoundingUtil.COM07_MarumeEx((dSunpou1 / 2) * (dSunpou1 / 2) * dHijyu, 3, True)) * dSunpou4) / 1000, 3, True)
+                        decTaniJyuryo = Com07.COM07_MarumeEx((CDec(Com07.COM07_MarumeEx((dSunpou1 / 2) * (dSunpou1 / 2) * dHijyu, 3, True)) * dSunpou4) / 1000, 3, True)
 
-                    Case SharedDefinitions.genmJurKeiFl.FlatBar
+                    Case FKDef.genmJurKeiFl.FlatBar
 
-                        decTaniJyuryo = RoundingUtil.COM07_MarumeEx((CDec(RoundingUtil.COM07_MarumeEx(dSunpou1 * dSunpou2 * dHijyu / 1000, 3, True)) * dSunpou4) / 1000, 3, True)
+                        decTaniJyuryo = Com07.COM07_MarumeEx((CDec(Com07.COM07_MarumeEx(dSunpou1 * dSunpou2 * dHijyu / 1000, 3, True)) * dSunpou4) / 1000, 3, True)
 
-                    Case SharedDefinitions.genmJurKeiFl.Ita
+                    Case FKDef.genmJurKeiFl.Ita
                         Dim dTaniJyuryo As Decimal = 0
 
                         '単位重量 = ((板厚×比重)+目付)×幅×長さ÷１００００００
 
-                        Dim dMenseki As Decimal = RoundingUtil.COM07_MarumeEx((dSunpou2 * dSunpou4) / 1000000, 4, True)
+                        Dim dMenseki As Decimal = Com07.COM07_MarumeEx((dSunpou2 * dSunpou4) / 1000000, 4, True)
 
-                        dTaniJyuryo = RoundingUtil.COM07_MarumeEx((dSunpou1 * dHijyu), 4, True)
+                        dTaniJyuryo = Com07.COM07_MarumeEx((dSunpou1 * dHijyu), 4, True)
 
                         dTaniJyuryo = dTaniJyuryo + PI_Metuke
 
-                        decTaniJyuryo = RoundingUtil.COM07_MarumeEx((dMenseki * dTaniJyuryo), 3, True)
+                        decTaniJyuryo = Com07.COM07_MarumeEx((dMenseki * dTaniJyuryo), 3, True)
 
-                    Case SharedDefinitions.genmJurKeiFl.Rokkaku
+                    Case FKDef.genmJurKeiFl.Rokkaku
 
-                        decTaniJyuryo = RoundingUtil.COM07_MarumeEx((CDec(RoundingUtil.COM07_MarumeEx(((dSunpou1 / 2) * (dSunpou1 / 2)) * 3.464 * dHijyu / 1000, 3, True)) * dSunpou4) / 1000, 3, True)
+                        decTaniJyuryo = Com07.COM07_MarumeEx((CDec(Com07.COM07_MarumeEx(((dSunpou1 / 2) * (dSunpou1 / 2)) * 3.464 * dHijyu / 1000, 3, True)) * dSunpou4) / 1000, 3, True)
 
-                    Case SharedDefinitions.genmJurKeiFl.Coil
+                    Case FKDef.genmJurKeiFl.Coil
 
                         ' Coil takes its unit weight from the lot. It is only used with the LOT
                         ' flag and a non-zero lot serial. A failed lookup leaves the result at 0
                         ' and shows any message returned in sErrMsg.
-                        If (PI_LotFl = SharedDefinitions.genmLotFl.LOT) And (PI_LotRenban <> 0) Then
+                        If (PI_LotFl = FKDef.genmLotFl.LOT) And (PI_LotRenban <> 0) Then
 
-                            If LotSelection.GetLotInputInfo(PI_LotRenban, uLotInfo, sErrMsg, "") <> 0 Then
+                            If FK13Lot.GetLotInputInfo(PI_LotRenban, uLotInfo, sErrMsg, "") <> 0 Then
                                 Exit Try
                             End If
 
                             ' A lot with zero pieces or a zero second dimension is skipped rather
                             ' than divided by.
                             If Not ((uLotInfo.LOT_INSU = 0) Or (uLotInfo.LOT_SUNPOU_2 = 0)) Then
-                                decTaniJyuryo = RoundingUtil.COM07_MarumeEx((((dSunpou2 * uLotInfo.LOT_JUR) / uLotInfo.LOT_INSU) / uLotInfo.LOT_SUNPOU_2), 3, True)
+                                decTaniJyuryo = Com07.COM07_MarumeEx((((dSunpou2 * uLotInfo.LOT_JUR) / uLotInfo.LOT_INSU) / uLotInfo.LOT_SUNPOU_2), 3, True)
                             End If
 
                         End If
@@ -338,11 +338,11 @@ Partial Public Class StockEntryForm
                             decTaniJyuryo = PO_TaniJur
                         End If
 
-                    Case SharedDefinitions.genmJurKeiFl.JurSur
+                    Case FKDef.genmJurKeiFl.JurSur
                         ' For these shapes the unit weight is entered by hand, so the incoming
                         ' value passes through unchanged.
                         decTaniJyuryo = PO_TaniJur
-                    Case SharedDefinitions.genmJurKeiFl.JurNagasaSur
+                    Case FKDef.genmJurKeiFl.JurNagasaSur
                         decTaniJyuryo = PO_TaniJur
                 End Select
 
@@ -382,8 +382,8 @@ Partial Public Class StockEntryForm
     ''' <param name="PI_Insu">員数</param>
     ''' <param name="PI_JurHsuFl">重量端数フラグ</param>
     ''' <param name="PO_Jur">重量</param>
-    Private Sub AutoCalc_Jur(ByVal PI_JurKeiFl As SharedDefinitions.genmJurKeiFl, _
-   ByVal PI_TaniJur As Decimal, ByVal PI_Sunpou4 As Decimal, ByVal PI_Insu As Decimal, ByVal PI_JurHsuFl As SharedDefinitions.genmJurHsuFl, ByRef PO_Jur As Decimal)
+    Private Sub AutoCalc_Jur(ByVal PI_JurKeiFl As FKDef.genmJurKeiFl, _
+   ByVal PI_TaniJur As Decimal, ByVal PI_Sunpou4 As Decimal, ByVal PI_Insu As Decimal, ByVal PI_JurHsuFl As FKDef.genmJurHsuFl, ByRef PO_Jur As Decimal)
 
         Const FUNCTION_NAME As String = "AutoCalc_Jur"
         Dim sErrMsg As String = ""
@@ -395,53 +395,53 @@ Partial Public Class StockEntryForm
             Dim decTyoseiJur As Decimal
             Select Case PI_JurKeiFl
 
-                Case SharedDefinitions.genmJurKeiFl.Kan _
-                 , SharedDefinitions.genmJurKeiFl.Maru _
-                 , SharedDefinitions.genmJurKeiFl.Ita _
-                 , SharedDefinitions.genmJurKeiFl.JurSur _
-                 , SharedDefinitions.genmJurKeiFl.Rokkaku _
-                 , SharedDefinitions.genmJurKeiFl.FlatBar _
-                 , SharedDefinitions.genmJurKeiFl.Coil
+                Case FKDef.genmJurKeiFl.Kan _
+                 , FKDef.genmJurKeiFl.Maru _
+                 , FKDef.genmJurKeiFl.Ita _
+                 , FKDef.genmJurKeiFl.JurSur _
+                 , FKDef.genmJurKeiFl.Rokkaku _
+                 , FKDef.genmJurKeiFl.FlatBar _
+                 , FKDef.genmJurKeiFl.Coil
 
                     ' The weight is unit weight × pieces. JIS mode rounds to 1 decimal, up/down
                     ' mode rounds to a whole number, and the operational modes use the configured
                     ' weight decimals. Any other flag value leaves 0.
                     Select Case PI_JurHsuFl
-                        Case SharedDefinitions.genmJurHsuFl.MarumeJis
-                            decJur = RoundingUtil.COM07_MarumeEx(PI_TaniJur * PI_Insu, 1, True)
+                        Case FKDef.genmJurHsuFl.MarumeJis
+                            decJur = Com07.COM07_MarumeEx(PI_TaniJur * PI_Insu, 1, True)
 
-                        Case SharedDefinitions.genmJurHsuFl.MarumeUpDown
-                            decJur = RoundingUtil.COM07_RoundDecimal(CDbl(PI_TaniJur * PI_Insu), _
-                             0, RoundingUtil.Com07_RoundKbn.UpDown, False)
+                        Case FKDef.genmJurHsuFl.MarumeUpDown
+                            decJur = Com07.COM07_RoundDecimal(CDbl(PI_TaniJur * PI_Insu), _
+                             0, Com07.Com07_RoundKbn.UpDown, False)
 
-                        Case SharedDefinitions.genmJurHsuFl.UnyouJis
-                            decJur = RoundingUtil.COM07_MarumeEx(PI_TaniJur * PI_Insu, AppCore.gKetaJUR_SYOSU_CALC, False)
+                        Case FKDef.genmJurHsuFl.UnyouJis
+                            decJur = Com07.COM07_MarumeEx(PI_TaniJur * PI_Insu, FK01.gKetaJUR_SYOSU_CALC, False)
 
-                        Case SharedDefinitions.genmJurHsuFl.UnyouDown
-                            decJur = RoundingUtil.COM07_RoundDecimal(CDbl(PI_TaniJur * PI_Insu), _
-                             AppCore.gKetaJUR_SYOSU_CALC, RoundingUtil.Com07_RoundKbn.Down, False)
+                        Case FKDef.genmJurHsuFl.UnyouDown
+                            decJur = Com07.COM07_RoundDecimal(CDbl(PI_TaniJur * PI_Insu), _
+                             FK01.gKetaJUR_SYOSU_CALC, Com07.Com07_RoundKbn.Down, False)
                     End Select
 
-                Case SharedDefinitions.genmJurKeiFl.JurNagasaSur
+                Case FKDef.genmJurKeiFl.JurNagasaSur
                     ' Here the unit weight is per unit length. It is scaled by length / 1000 and
                     ' rounded to 3 decimals before the piece count is applied. For example, 2.5 ×
                     ' 3500 / 1000 = 8.75, and with 4 pieces that gives 35.0 under JIS mode.
-                    decTyoseiJur = RoundingUtil.COM07_MarumeEx((PI_TaniJur * PI_Sunpou4) / 1000, 3, True)
+                    decTyoseiJur = Com07.COM07_MarumeEx((PI_TaniJur * PI_Sunpou4) / 1000, 3, True)
 
                     Select Case PI_JurHsuFl
-                        Case SharedDefinitions.genmJurHsuFl.MarumeJis
-                            decJur = RoundingUtil.COM07_MarumeEx(decTyoseiJur * PI_Insu, 1, True)
+                        Case FKDef.genmJurHsuFl.MarumeJis
+                            decJur = Com07.COM07_MarumeEx(decTyoseiJur * PI_Insu, 1, True)
 
-                        Case SharedDefinitions.genmJurHsuFl.MarumeUpDown
-                            decJur = RoundingUtil.COM07_RoundDecimal(CDbl(decTyoseiJur * PI_Insu), _
-                             0, RoundingUtil.Com07_RoundKbn.UpDown, False)
+                        Case FKDef.genmJurHsuFl.MarumeUpDown
+                            decJur = Com07.COM07_RoundDecimal(CDbl(decTyoseiJur * PI_Insu), _
+                             0, Com07.Com07_RoundKbn.UpDown, False)
 
-                        Case SharedDefinitions.genmJurHsuFl.UnyouJis
-                            decJur = RoundingUtil.COM07_MarumeEx(decTyoseiJur * PI_Insu, AppCore.gKetaJUR_SYOSU_CALC, False)
+                        Case FKDef.genmJurHsuFl.UnyouJis
+                            decJur = Com07.COM07_MarumeEx(decTyoseiJur * PI_Insu, FK01.gKetaJUR_SYOSU_CALC, False)
 
-                        Case SharedDefinitions.genmJurHsuFl.UnyouDown
-                            decJur = RoundingUtil.COM07_RoundDecimal(CDbl(decTyoseiJur * PI_Insu), _
-                             AppCore.gKetaJUR_SYOSU_CALC, RoundingUtil.Com07_RoundKbn.Down, False)
+                        Case FKDef.genmJurHsuFl.UnyouDown
+                            decJur = Com07.COM07_RoundDecimal(CDbl(decTyoseiJur * PI_Insu), _
+                             FK01.gKetaJUR_SYOSU_CALC, Com07.Com07_RoundKbn.Down, False)
 
                     End Select
 
@@ -481,7 +481,7 @@ Partial Public Class StockEntryForm
     ''' <param name="PI_KngHsuFl">金額端数フラグ</param>
     ''' <param name="PO_Kin">金額</param>
     Private Sub AutoCalc_Kin(ByVal PI_GTankaKbn As String, ByVal PI_Insu As Decimal, ByVal PI_Jur As Decimal, _
-                             ByVal PI_Tanka As Decimal, ByVal PI_KngHsuFl As SharedDefinitions.genmKngHsuFl, ByRef PO_Kin As Decimal)
+                             ByVal PI_Tanka As Decimal, ByVal PI_KngHsuFl As FKDef.genmKngHsuFl, ByRef PO_Kin As Decimal)
 
         Const FUNCTION_NAME As String = "AutoCalc_Kin"
         Dim sErrMsg As String = ""
@@ -495,10 +495,10 @@ Partial Public Class StockEntryForm
             If PI_GTankaKbn = "K" Then   'K は重量単価の意味
                 ' The amount fraction flag is passed directly as the rounding kind, and the amount
                 ' is rounded to a whole number.
-                decKin = RoundingUtil.COM07_RoundDecimal(CDbl(PI_Jur * PI_Tanka), _
+                decKin = Com07.COM07_RoundDecimal(CDbl(PI_Jur * PI_Tanka), _
                   0, PI_KngHsuFl, True)
             Else
-                decKin = RoundingUtil.COM07_RoundDecimal(CDbl(PI_Insu * PI_Tanka), _
+                decKin = Com07.COM07_RoundDecimal(CDbl(PI_Insu * PI_Tanka), _
                           0, PI_KngHsuFl, True)
             End If
 
@@ -556,31 +556,31 @@ Partial Public Class StockEntryForm
             Select Case cboSyoriKbn.SelectedIndex
 
                 Case 1
-                    AppCore.FK01_WriteOpeLog("追加", "処理区分: " & cboSyoriKbn.Text & ", " _
+                    FK01.FK01_WriteOpeLog("追加", "処理区分: " & cboSyoriKbn.Text & ", " _
                         & "入庫倉庫コード: " & txtNyuSoukoCd.Text & ", " _
                         & "伝票日付: " & txtDenYmd.Text.Trim)
 
                 Case 2
 
-                    AppCore.FK01_WriteOpeLog("追加", "処理区分: " & cboSyoriKbn.Text & ", " _
+                    FK01.FK01_WriteOpeLog("追加", "処理区分: " & cboSyoriKbn.Text & ", " _
                         & "出庫倉庫コード: " & txtSyuSoukoCd.Text & ", " _
                         & "伝票日付: " & txtDenYmd.Text.Trim)
 
                 Case 3
 
-                    AppCore.FK01_WriteOpeLog("追加", "処理区分: " & cboSyoriKbn.Text & ", " _
+                    FK01.FK01_WriteOpeLog("追加", "処理区分: " & cboSyoriKbn.Text & ", " _
                         & "入庫倉庫コード: " & txtNyuSoukoCd.Text & ", " _
                         & "出庫倉庫コード: " & txtSyuSoukoCd.Text & ", " _
                         & "伝票日付: " & txtDenYmd.Text.Trim)
 
                 Case 4
 
-                    AppCore.FK01_WriteOpeLog("追加", "処理区分: " & cboSyoriKbn.Text & ", " _
+                    FK01.FK01_WriteOpeLog("追加", "処理区分: " & cboSyoriKbn.Text & ", " _
                         & "伝票日付: " & txtDenYmd.Text.Trim)
 
                 Case 5
 
-                    AppCore.FK01_WriteOpeLog("追加", "処理区分: " & cboSyoriKbn.Text & ", " _
+                    FK01.FK01_WriteOpeLog("追加", "処理区分: " & cboSyoriKbn.Text & ", " _
                         & "入庫倉庫コード: " & txtNyuSoukoCd.Text & ", " _
                         & "出庫倉庫コード: " & txtSyuSoukoCd.Text & ", " _
                         & "伝票日付: " & txtDenYmd.Text.Trim)
@@ -605,7 +605,7 @@ Partial Public Class StockEntryForm
                 .TaskType = bgKousinType.DataInsert
 
                 ' The maintenance time comes from the server clock, not the local one.
-                .MntYmd = AppCore.gcnnMain.GetSvrTime(False)
+                .MntYmd = FK01.gcnnMain.GetSvrTime(False)
             End With
 
             'キック関連情報をクリア

@@ -1,7 +1,7 @@
-Imports MiteRio.InOutService
+Imports MiteRio.CLS_D41_Nsk
 Imports FarPoint.Win.Spread
 Partial Public Class StockEntryForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
     '-- 伝票明細クラス----------------------
 
@@ -61,7 +61,7 @@ Partial Public Class StockEntryForm
 
             '操作履歴の書込み
             '操作区分="修正"
-            AppCore.FK01_WriteOpeLog("修正　", "入出庫No: " & txtDenNo.Text & ", " & _
+            FK01.FK01_WriteOpeLog("修正　", "入出庫No: " & txtDenNo.Text & ", " & _
                                           "処理区分: " & cboSyoriKbn.Text & ", " & _
                                           "伝票日付: " & txtDenYmd.Text.Trim)
 
@@ -70,7 +70,7 @@ Partial Public Class StockEntryForm
             With m_BgKousin
                 .Initialize()
                 .TaskType = bgKousinType.DataUpdate
-                .MntYmd = AppCore.gcnnMain.GetSvrTime(False)
+                .MntYmd = FK01.gcnnMain.GetSvrTime(False)
             End With
             m_BgKick.Initialize()
             ' RunWorkerAsync throws InvalidOperationException while the worker is busy. That lands
@@ -143,14 +143,14 @@ Partial Public Class StockEntryForm
 
             '操作履歴の書込み
             '操作区分="削除"
-            AppCore.FK01_WriteOpeLog("削除", "入出庫No: " & txtDenNo.Text & ", " & _
+            FK01.FK01_WriteOpeLog("削除", "入出庫No: " & txtDenNo.Text & ", " & _
                                           "処理区分: " & cboSyoriKbn.Text & ", " & _
                                           "伝票日付: " & txtDenYmd.Text.Trim)
 
             With m_BgKousin
                 .Initialize()
                 .TaskType = bgKousinType.DataDelete
-                .MntYmd = AppCore.gcnnMain.GetSvrTime(False)
+                .MntYmd = FK01.gcnnMain.GetSvrTime(False)
             End With
             m_BgKick.Initialize()
             bgwKousin.RunWorkerAsync()
@@ -196,8 +196,8 @@ Partial Public Class StockEntryForm
             Dim wkIntRet As Integer  'Integer 処理結果
 
             With m_NskNew
-                .KAISYA_CD = AppCore.gstrKaiCd                             '会社コード
-                wkIntRet = AppCore.FK01_CalcKessanYmd(txtDenYmd.Text, .SETL_YMD) '決算期算出
+                .KAISYA_CD = FK01.gstrKaiCd                             '会社コード
+                wkIntRet = FK01.FK01_CalcKessanYmd(txtDenYmd.Text, .SETL_YMD) '決算期算出
                 If wkIntRet <> 0 Then
                     ' Only -100 gets a message. Any other non-zero result returns -255 with an
                     ' empty message.
@@ -208,7 +208,7 @@ Partial Public Class StockEntryForm
                     GoTo PROC_EXIT
                 End If
                 ' Unlike the fiscal-period call above, this result is not checked.
-                Call AppCore.FK01_CalcMonSimYmd(txtDenYmd.Text, .MON_SIMYMD)             '月初月末算出
+                Call FK01.FK01_CalcMonSimYmd(txtDenYmd.Text, .MON_SIMYMD)             '月初月末算出
                 .DEN_YMD = txtDenYmd.Text                                   '伝票日付
                 .DENKU_CD = cboSyoriKbn.SelectedItem.Tag                    '伝区コード(区分コード)
                 ' For DENKU_CD 714 both warehouse codes are stored empty. The warehouse names and
@@ -229,10 +229,10 @@ Partial Public Class StockEntryForm
                 ' The saved header always goes back to not issued, even when the loaded slip was
                 ' issued. SubDataUpdate warns about that case from m_NskOld before saving.
                 .DENH_FL = 0                                                '伝票発行済フラグ  =0
-                .INPMAN = AppCore.gstrInpMan                               '入力担当者名
+                .INPMAN = FK01.gstrInpMan                               '入力担当者名
                 ' The slip-type name is looked up from the list by the code just taken from the
                 ' combo's Tag.
-                .DENKU_RM = m_DenkuNskAll(DenkuLookup.FK07_GetDenkuIdx(m_DenkuNskAll, .DENKU_CD)).DENKU_RM    '伝区名
+                .DENKU_RM = m_DenkuNskAll(FK07.FK07_GetDenkuIdx(m_DenkuNskAll, .DENKU_CD)).DENKU_RM    '伝区名
                 .NYUSOUKO_RM = m_NyuSouko.SOUKO_RM                              '入庫Ｍ倉庫名
                 .NYUSOUKO_JIGYOU_CD = m_NyuSouko.JIGYOU_CD                      '入庫Ｍ事業所コード
                 .SYUSOUKO_RM = m_SyuSouko.SOUKO_RM                              '出庫Ｍ倉庫名
@@ -444,7 +444,7 @@ PROC_EXIT:
                         m_SpdInfo.Fld(23).Retu)
 
                 '入出庫引取使用　注文情報
-                If AppCore.gkinoNYUSYUKO_USE_JYUNOMEISAI AndAlso (cboSyoriKbn.SelectedIndex = 2 _
+                If FK01.gkinoNYUSYUKO_USE_JYUNOMEISAI AndAlso (cboSyoriKbn.SelectedIndex = 2 _
                        Or cboSyoriKbn.SelectedIndex = 4) Then
                     'JDATA_NO: Valueを取得し、Integerに変換する
                     wkHans.JDATA_NO = SpdComm.GetCellValue_Integer(spd1_Main, _
@@ -566,11 +566,11 @@ PROC_EXIT:
                     Else
                         wkHans.SUR_TANKA_ZEIOFF = (wkHans.ZEIOFF / wkHans.INSU)
                     End If
-                    wkHans.SUR_TANKA_ZEIOFF = RoundingUtil.COM07_RoundDecimal(wkHans.SUR_TANKA_ZEIOFF, 8, RoundingUtil.Com07_RoundKbn.UpDown, False)
+                    wkHans.SUR_TANKA_ZEIOFF = Com07.COM07_RoundDecimal(wkHans.SUR_TANKA_ZEIOFF, 8, Com07.Com07_RoundKbn.UpDown, False)
                     If wkHans.TANKA = 0 Then
                         If wkHans.JUR <> 0 Then
                             wkHans.JUR_TANKA_ZEIOFF = (wkHans.ZEIOFF / wkHans.JUR)
-                            wkHans.JUR_TANKA_ZEIOFF = RoundingUtil.COM07_RoundDecimal(wkHans.JUR_TANKA_ZEIOFF, 8, RoundingUtil.Com07_RoundKbn.UpDown, False)
+                            wkHans.JUR_TANKA_ZEIOFF = Com07.COM07_RoundDecimal(wkHans.JUR_TANKA_ZEIOFF, 8, Com07.Com07_RoundKbn.UpDown, False)
                         Else
                             wkHans.JUR_TANKA_ZEIOFF = 0
                         End If
@@ -584,7 +584,7 @@ PROC_EXIT:
                     If wkHans.TANKA = 0 Then
                         If wkHans.INSU <> 0 Then
                             wkHans.SUR_TANKA_ZEIOFF = (wkHans.ZEIOFF / wkHans.INSU)
-                            wkHans.SUR_TANKA_ZEIOFF = RoundingUtil.COM07_RoundDecimal(wkHans.SUR_TANKA_ZEIOFF, 8, RoundingUtil.Com07_RoundKbn.UpDown, False)
+                            wkHans.SUR_TANKA_ZEIOFF = Com07.COM07_RoundDecimal(wkHans.SUR_TANKA_ZEIOFF, 8, Com07.Com07_RoundKbn.UpDown, False)
                         Else
                             wkHans.SUR_TANKA_ZEIOFF = 0
                         End If
@@ -596,11 +596,11 @@ PROC_EXIT:
                     Else
                         wkHans.JUR_TANKA_ZEIOFF = (wkHans.ZEIOFF / wkHans.JUR)
                     End If
-                    wkHans.JUR_TANKA_ZEIOFF = RoundingUtil.COM07_RoundDecimal(wkHans.JUR_TANKA_ZEIOFF, 8, RoundingUtil.Com07_RoundKbn.UpDown, False)
+                    wkHans.JUR_TANKA_ZEIOFF = Com07.COM07_RoundDecimal(wkHans.JUR_TANKA_ZEIOFF, 8, Com07.Com07_RoundKbn.UpDown, False)
 
                 End If
 
-                wkHans.INPMAN = AppCore.gstrInpMan                     '入力担当者名
+                wkHans.INPMAN = FK01.gstrInpMan                     '入力担当者名
                 wkHans.CNTER = -1    '更新時カウンタチェック用
                 If wkDataNo = 0 Then            '明細SEQがない場合、新規と判定する
                     If wkHans.DelChk = True Then   'DelがTrueであれば追加、削除の処理のためSkipに設定

@@ -8,7 +8,7 @@ Imports FarPoint.Win.Spread.CellType
 
 
 Partial Public Class StockEntryForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
 #Region "定数"
 #End Region
@@ -44,7 +44,7 @@ Partial Public Class StockEntryForm
         Dim ret As Integer = -255
 
         Dim iRet As Integer
-        Dim arySTOCK As New List(Of InOutService.StockHeaderRecord)
+        Dim arySTOCK As New List(Of CLS_D41_Nsk.gtypNskHd)
 
         Dim i As Integer
         Dim iDanNo As Integer
@@ -77,7 +77,7 @@ Partial Public Class StockEntryForm
             If m_Mode = MyMode.Add_2 Then
                 ' The duplicate-number check runs only for a new slip whose number is typed in.
                 ' Under any other numbering method the number is not checked here.
-                If m_Saiban.SAIBANHOU = SharedDefinitions.genmSaibanHou.Nyuryoku Then
+                If m_Saiban.SAIBANHOU = FKDef.genmSaibanHou.Nyuryoku Then
                     If txtDenNo.Text = "" Then
                         PO_FocusCtl = Me.txtDenNo
                         PO_ErrMsg = "伝票Noを入力して下さい。"
@@ -128,19 +128,19 @@ Partial Public Class StockEntryForm
 
             ' The limits are compared to the entered date as strings, so both sides must share the
             ' same digit layout for the order to hold. An empty limit means no bound on that side.
-            If Trim(AppCore.gunyINP_MIN_YMD) <> "" Then
-                If AppCore.gunyINP_MIN_YMD > Me.txtDenYmd.Text Then
+            If Trim(FK01.gunyINP_MIN_YMD) <> "" Then
+                If FK01.gunyINP_MIN_YMD > Me.txtDenYmd.Text Then
                     PO_FocusCtl = Me.txtDenYmd
-                    PO_ErrMsg = "入出庫日には、入力可能年月日自(" & DateFormatter.ToYMDFormat(AppCore.gunyINP_MIN_YMD, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD) & ")以降の日付のみ入力可能です。"
+                    PO_ErrMsg = "入出庫日には、入力可能年月日自(" & Com06.ToYMDFormat(FK01.gunyINP_MIN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")以降の日付のみ入力可能です。"
                     Exit Try
                 End If
 
             End If
 
-            If Trim(AppCore.gunyINP_MAX_YMD) <> "" Then
-                If Me.txtDenYmd.Text > AppCore.gunyINP_MAX_YMD Then
+            If Trim(FK01.gunyINP_MAX_YMD) <> "" Then
+                If Me.txtDenYmd.Text > FK01.gunyINP_MAX_YMD Then
                     PO_FocusCtl = Me.txtDenYmd
-                    PO_ErrMsg = "入出庫日には、入力可能年月日至(" & DateFormatter.ToYMDFormat(AppCore.gunyINP_MAX_YMD, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD) & ")以下の日付のみ入力可能です。"
+                    PO_ErrMsg = "入出庫日には、入力可能年月日至(" & Com06.ToYMDFormat(FK01.gunyINP_MAX_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")以下の日付のみ入力可能です。"
                     Exit Try
                 End If
 
@@ -164,7 +164,7 @@ Partial Public Class StockEntryForm
                     If m_NskNew.Bd(iDanNo).DelChk = False Then
                         ' The index is negative when the line's code is not in the master, and the
                         ' sign checks below are then skipped for that line.
-                        iDenkuIdx = DenkuLookup.FK07_GetDenkuIdx(m_Denku, m_NskNew.Bd(iDanNo).DENKU_CD)
+                        iDenkuIdx = FK07.FK07_GetDenkuIdx(m_Denku, m_NskNew.Bd(iDanNo).DENKU_CD)
 
                         ' The sign rules below apply only to cells the user can edit, so a locked
                         ' cell never raises a sign warning.
@@ -204,9 +204,9 @@ Partial Public Class StockEntryForm
                                 ' A lot-managed product with no lot number fails only when the lot
                                 ' setting is not Need. When it is Need, an empty lot passes this
                                 ' check.
-                                If m_NskNew.Bd(iDanNo).Hin_LOT_FL = SharedDefinitions.genmLotFl.LOT Then
+                                If m_NskNew.Bd(iDanNo).Hin_LOT_FL = FKDef.genmLotFl.LOT Then
                                     If m_NskNew.Bd(iDanNo).LOT_NO.Trim = "" Then
-                                        If AppCore.gunyLOT_YOUHI <> SharedDefinitions.genmLotYouhi.Need Then
+                                        If FK01.gunyLOT_YOUHI <> FKDef.genmLotYouhi.Need Then
                                             PO_ErrRow = i + m_SpdInfo.Fld(4).Dan
                                             PO_ErrCol = m_SpdInfo.Fld(4).Retu
                                             PO_ErrMsg = "運用設定のロット管理要否が「不要」になっていますが、" & ControlChars.CrLf & _
@@ -223,7 +223,7 @@ Partial Public Class StockEntryForm
                         ' check.
                         If Trim(m_NskNew.Bd(iDanNo).HIN_CD) <> "" Then
                             If Trim(m_NskNew.Bd(iDanNo).DENKU_CD) <> "713" Then
-                                If m_NskNew.Bd(iDanNo).Hin_ZAIKO_YOUHI <> SharedDefinitions.genmZaikoYouhi.Need Then
+                                If m_NskNew.Bd(iDanNo).Hin_ZAIKO_YOUHI <> FKDef.genmZaikoYouhi.Need Then
                                     PO_ErrRow = i + m_SpdInfo.Fld(4).Dan
                                     PO_ErrCol = m_SpdInfo.Fld(4).Retu
                                     PO_ErrMsg = "この商品は在庫管理不要の商品です。"
@@ -243,7 +243,7 @@ Partial Public Class StockEntryForm
                                 '在庫チェックV1.05追加--------------------------------------------------
                                 '伝票チェック作成 2009.08.05
                                 If Me.cboSyoriKbn.SelectedIndex <> 3 Then
-                                    If AppCore.gunyCHECK_ZAIKO <> 0 Then
+                                    If FK01.gunyCHECK_ZAIKO <> 0 Then
 
                                         '庫内有りの場合入庫・移動・廃棄時の入庫倉庫・庫内移動・移動時出庫・廃棄時の倉庫
                                         If Trim(m_NyuSouko.SOUKO_CD) <> "" Or (Me.cboSyoriKbn.SelectedIndex = 4 AndAlso m_NskNew.Bd(iDanNo).DENKU_CD = "711") Then
@@ -275,7 +275,7 @@ Partial Public Class StockEntryForm
                                                 Case 0, 100
                                                 Case 200
                                                     '在庫不足の場合  2009.08.13
-                                                    If AppCore.gunyCHECK_ZAIKO = SharedDefinitions.genmCheck3Type.Warning Then
+                                                    If FK01.gunyCHECK_ZAIKO = FKDef.genmCheck3Type.Warning Then
                                                         PO_ErrRow = i + m_SpdInfo.Fld(4).Dan
                                                         PO_ErrCol = m_SpdInfo.Fld(4).Retu
 
@@ -346,7 +346,7 @@ Partial Public Class StockEntryForm
                                                 Case 200
                                                 Case 100
                                                     '在庫不足の場合  2009.08.13
-                                                    If AppCore.gunyCHECK_ZAIKO = SharedDefinitions.genmCheck3Type.Warning Then
+                                                    If FK01.gunyCHECK_ZAIKO = FKDef.genmCheck3Type.Warning Then
                                                         PO_ErrRow = i + m_SpdInfo.Fld(4).Dan
                                                         PO_ErrCol = m_SpdInfo.Fld(4).Retu
 
@@ -393,12 +393,12 @@ Partial Public Class StockEntryForm
                         End If
                         '受注明細 2010.01.05
                         '出庫の場合で必須設定がされていたら受注明細Noの入力チェック
-                        If AppCore.gkinoNYUSYUKO_USE_JYUNOMEISAI Then
+                        If FK01.gkinoNYUSYUKO_USE_JYUNOMEISAI Then
                             ' A line-level order number is required only when the feature and its
                             ' mandatory flag are both on, for processing type index 2 on a 712
                             ' line.
                             If ((cboSyoriKbn.SelectedIndex = 2) Or (cboSyoriKbn.SelectedIndex = 2)) AndAlso m_NskNew.Bd(iDanNo).DENKU_CD = "712" Then
-                                If Trim(m_NskNew.Bd(iDanNo).JYU_NO) = "" AndAlso AppCore.gkinoNYUSYUKO_HISSU_JYUNO Then
+                                If Trim(m_NskNew.Bd(iDanNo).JYU_NO) = "" AndAlso FK01.gkinoNYUSYUKO_HISSU_JYUNO Then
                                     PO_ErrRow = i + m_SpdInfo.Fld(24).Dan
                                     PO_ErrCol = m_SpdInfo.Fld(24).Retu
                                     PO_ErrMsg = "明細受注Noを入力して下さい。"

@@ -1,7 +1,7 @@
 Imports System.ComponentModel
 
 Partial Public Class StockEntryForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
     '実行時書き換えの起こらない共通変数
 
@@ -40,9 +40,9 @@ Partial Public Class StockEntryForm
         Dim L_RTN As Integer = -255
         Dim L_INT_RTN As Integer
         Dim L_DS_ZaikoData As New DataSet
-        Dim L_ZaikoKeyInfo As New StockCalc.typZaikoCalcInfo               '在庫計算用キー情報
-        Dim L_SaiteiZaikoInfo As New StockCalc.typM53SoukoHin             '商品マスタ在庫情報
-        Dim L_ZaikoInfo As New StockCalc.typZaikoCalcInfo                  '在庫情報（実在庫数、有効在庫数を返却します）
+        Dim L_ZaikoKeyInfo As New FK13_ZAIKO.typZaikoCalcInfo               '在庫計算用キー情報
+        Dim L_SaiteiZaikoInfo As New FK13_ZAIKO.typM53SoukoHin             '商品マスタ在庫情報
+        Dim L_ZaikoInfo As New FK13_ZAIKO.typZaikoCalcInfo                  '在庫情報（実在庫数、有効在庫数を返却します）
 
         Dim i As Integer
         Dim L_IDX_NO_SAITEI_ZAIKO As Boolean = False
@@ -135,7 +135,7 @@ Partial Public Class StockEntryForm
             '  最低在庫員数等の取得
             '-----------------------------------------------------
             L_DS_ZaikoData = New DataSet
-            L_INT_RTN = StockCalc.GetSaiteiSaidaiZaiko(L_SaiteiZaikoInfo, PO_ErrMsg)
+            L_INT_RTN = FK13_ZAIKO.GetSaiteiSaidaiZaiko(L_SaiteiZaikoInfo, PO_ErrMsg)
             If L_INT_RTN <> 0 Then
                 '戻り値15（最適在庫マスタにレコードなし）はエラーとしない
                 If L_INT_RTN = 15 Then
@@ -149,7 +149,7 @@ Partial Public Class StockEntryForm
             ' 在庫計算を行う
             '-----------------------------------------------------
             L_DS_ZaikoData = New DataSet
-            L_INT_RTN = StockCalc.GetZaikoData(L_ZaikoKeyInfo, L_DS_ZaikoData, PO_ErrMsg, True)
+            L_INT_RTN = FK13_ZAIKO.GetZaikoData(L_ZaikoKeyInfo, L_DS_ZaikoData, PO_ErrMsg, True)
             ' Only a negative return is a failure; a positive one goes on with whatever data came
             ' back.
             If (L_INT_RTN < 0) Then GoTo Zaiko_Proc_End
@@ -188,7 +188,7 @@ Partial Public Class StockEntryForm
                 L_DS_ZaikoData = New DataSet
                 ' The same exclusion as the item figures: this slip, slip type 7, is left out of
                 ' the lot stock.
-                L_INT_RTN = LotSelection.GetOneLotZaiko(PI_LotRenban, L_LOT_ZAIKO_INSU, L_LOT_ZAIKO_JUR, PO_ErrMsg, "7", m_Target.DATA_NO)
+                L_INT_RTN = FK13Lot.GetOneLotZaiko(PI_LotRenban, L_LOT_ZAIKO_INSU, L_LOT_ZAIKO_JUR, PO_ErrMsg, "7", m_Target.DATA_NO)
                 If L_INT_RTN < 0 Then GoTo Zaiko_Proc_End
 
             End If
@@ -309,7 +309,7 @@ Partial Public Class StockEntryForm
             End If
 
             ' Only counts are compared. Weights appear in the message but never decide the result.
-            If AppCore.gkinoURI_PRIORITY_YUKOZAIKO = True Then
+            If FK01.gkinoURI_PRIORITY_YUKOZAIKO = True Then
                 '有効在庫員数でチェック
                 If L_SaiteiZaikoInfo.SAITEI_INSU > L_ZaikoInfo.YUKO_INSU Then
                     L_RTN = 100      '戻り値、最低在庫を下回ったフラグ
@@ -386,7 +386,7 @@ Zaiko_Proc_End:
 
         Dim L_I As Integer
         Dim L_MaxSeq As Integer
-        Dim L_NskBd As New InOutService.gtypNskBd
+        Dim L_NskBd As New CLS_D41_Nsk.gtypNskBd
 
         Try
             PO_ErrMsg = ""
@@ -426,8 +426,8 @@ Zaiko_Proc_End:
             ' number and item code, and only incoming (711) lot lines are checked.
             If m_NskOld.Bd.Count <> 0 Then
                 'ロットチェック
-                Dim L_NskBd_Chk As New InOutService.gtypNskBd
-                Dim L_OldBd_Chk As New InOutService.gtypNskBd
+                Dim L_NskBd_Chk As New CLS_D41_Nsk.gtypNskBd
+                Dim L_OldBd_Chk As New CLS_D41_Nsk.gtypNskBd
                 Dim L_Chk As New FK29LotCheck.gtypeCheckLotInfo
                 L_Chk.Initialize()
 
@@ -442,7 +442,7 @@ Zaiko_Proc_End:
                     For L_J As Integer = 0 To m_NskOld.Bd.Count - 1
                         L_OldBd_Chk = m_NskOld.Bd(L_J)
 
-                        If L_NskBd_Chk.MEI_SEQ = L_OldBd_Chk.MEI_SEQ AndAlso L_NskBd_Chk.Hin_LOT_FL = SharedDefinitions.genmLotFl.LOT AndAlso L_NskBd_Chk.DENKU_CD = "711" AndAlso _
+                        If L_NskBd_Chk.MEI_SEQ = L_OldBd_Chk.MEI_SEQ AndAlso L_NskBd_Chk.Hin_LOT_FL = FKDef.genmLotFl.LOT AndAlso L_NskBd_Chk.DENKU_CD = "711" AndAlso _
                                 L_NskBd_Chk.LOT_RENBAN = L_OldBd_Chk.LOT_RENBAN AndAlso L_NskBd_Chk.HIN_CD = L_OldBd_Chk.HIN_CD Then
 
                             ' The price matters only once the lot has been used somewhere; all
@@ -596,7 +596,7 @@ LotChk_End:
             ' The loop repeats until the target screen is closed or the user cancels.
             Do
                 '指定PGの表示チェック
-                L_INT_RTN = AppCore.FK01_FncCheckHyojiPG(PI_TargetPgId, L_WIN_HWND, PO_ErrMsg)
+                L_INT_RTN = FK01.FK01_FncCheckHyojiPG(PI_TargetPgId, L_WIN_HWND, PO_ErrMsg)
 
                 If L_INT_RTN = 0 Then
                     Exit Do
@@ -607,7 +607,7 @@ LotChk_End:
                     If L_INT_RTN = 15 Then
                         '表示中 は、リトライする
                         '最前面処理
-                        L_INT_RTN = AppCore.FK01_FncToTopGamen(L_WIN_HWND, PO_ErrMsg)
+                        L_INT_RTN = FK01.FK01_FncToTopGamen(L_WIN_HWND, PO_ErrMsg)
                         If (L_INT_RTN < 0) Then GoTo CheckHyojiPG_Proc_End
                     Else
                         GoTo CheckHyojiPG_Proc_End

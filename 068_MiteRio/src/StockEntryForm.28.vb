@@ -10,7 +10,7 @@ Imports FarPoint.Win.Spread.CellType
 
 
 Partial Public Class StockEntryForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
     '---------------------------------------------------------------------------
     '   定数宣言
@@ -45,7 +45,7 @@ Partial Public Class StockEntryForm
                     .IsEntryOk = False
                     'パッケージクリア処理パラメータセット
                     'エラーメッセージが存在する場合は先頭に改行を付与
-                    AppCore.FK01_FncClear_PGID(.TagerPdId, strErrMsg)
+                    FK01.FK01_FncClear_PGID(.TagerPdId, strErrMsg)
                     If strErrMsg <> "" Then
                         ' Messages are joined by a blank line. For example, "A" then "B" gives
                         ' "A", an empty line, then "B".
@@ -59,7 +59,7 @@ Partial Public Class StockEntryForm
                 End If
 
                 Select Case .TaskType
-                    Case bgKickType.NauChk
+                    Case bgKickType.KickXxx
                         '仮登録NAUチェック
 
                 End Select
@@ -104,18 +104,18 @@ Partial Public Class StockEntryForm
                     ' A duplicate error still switches the mode and sets focus. The default date,
                     ' the DATA_NO reset and the next slip number are applied only when there is no
                     ' error.
-                    Case bgKousinResult.NoErr, bgKousinResult.DupliErr
+                    Case bgKousinResult.Ok, bgKousinResult.Warikomi
                         Select Case .TaskType
                             Case bgKousinType.DataInsert
                                 Call SubChangeMode(MyMode.Add_1)
-                                If .Result = bgKousinResult.NoErr Then
+                                If .Result = bgKousinResult.Ok Then
                                     'デフォルト伝票日付セット
                                     m_KjnDate.DefaultDenYmd = m_NskNew.DEN_YMD
                                     'フォーカスを設定するデータ№をクリア
                                     m_Target.DATA_NO = 0
                                 End If
-                                If m_Saiban.SAIBANHOU <> SharedDefinitions.genmSaibanHou.Nyuryoku Then
-                                    If .Result = bgKousinResult.NoErr Then
+                                If m_Saiban.SAIBANHOU <> FKDef.genmSaibanHou.Nyuryoku Then
+                                    If .Result = bgKousinResult.Ok Then
                                         ' The next number is the saved one plus 1. For example,
                                         ' saved 1005 shows 1006. Modified is reset because this
                                         ' value is set by code, not typed.
@@ -219,7 +219,7 @@ Partial Public Class StockEntryForm
             If m_bAutoDenpyoBox = True Then
                 ' The F4 handler on the slip number box is only simulated after a save with no
                 ' error, and only in Edit_1 or Delete_1 mode.
-                If m_BgKousin.Result = bgKousinResult.NoErr Then
+                If m_BgKousin.Result = bgKousinResult.Ok Then
                     If (m_Mode = MyMode.Edit_1) _
                     OrElse (m_Mode = MyMode.Delete_1) Then
                         txtDenNo_KeyDown(txtDenNo, New KeyEventArgs(Keys.F4))
@@ -476,7 +476,7 @@ Partial Public Class StockEntryForm
             Me.Font = New Font(f.Name, PI_fontSize)
             ' The size actually applied is saved under FormFontSize, the key ReadUnyo_Settei reads
             ' back.
-            AppCore.FK01_WriteUnyoInfo("D41", gstrInpMan, "FormFontSize", CStr(Me.Font.Size), "", True, True, "", "", "", "")
+            FK01.FK01_WriteUnyoInfo("D41", gstrInpMan, "FormFontSize", CStr(Me.Font.Size), "", True, True, "", "", "", "")
 
         Catch ex As Exception
             Dim st As New StackTrace()
@@ -564,7 +564,7 @@ Partial Public Class StockEntryForm
     Private Sub ReadUnyo_Settei()
 
         Dim strErrMsg As String = ""
-        Dim l_aryUnyoInfo As New List(Of AppCore.gtypUnyoInfo)
+        Dim l_aryUnyoInfo As New List(Of FK01.gtypUnyoInfo)
 
         Try
             With g_Settei

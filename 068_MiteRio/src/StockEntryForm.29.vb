@@ -3,7 +3,7 @@ Option Explicit On
 Imports GrapeCity.Win.Editors
 
 Partial Public Class StockEntryForm
-    Inherits MiteRio.BaseEntryForm
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' Looks up one lot for the grid record starting at PI_FirstRow. Each field is read at the
@@ -13,7 +13,7 @@ Partial Public Class StockEntryForm
     Private Function GetLotRrenban(ByVal PI_FirstRow As Integer _
                 , ByVal PI_LOT_NO As String, ByVal PI_SUNPOU_1 As Decimal _
                 , ByVal PI_SUNPOU_2 As Decimal, ByVal PI_SUNPOU_3 As Decimal _
-                , ByVal PI_SUNPOU_4 As Decimal, ByRef PO_LotInfo As LotSelection.SelectedLot _
+                , ByVal PI_SUNPOU_4 As Decimal, ByRef PO_LotInfo As FK13Lot.gtypFK13SelLot _
                 , ByRef PO_ErrMsg As String) As Integer
 
         GetLotRrenban = -255
@@ -23,7 +23,7 @@ Partial Public Class StockEntryForm
         Dim WW_DtTmp As DataSet = Nothing
         Dim WW_Ds As DataSet = Nothing
 
-        Dim WW_KeiKbn As SharedDefinitions.genmJurKeiFl
+        Dim WW_KeiKbn As FKDef.genmJurKeiFl
         Dim WW_LOT_RENBAN As Integer
 
         Dim WW_LOT_JUR As Decimal
@@ -183,7 +183,7 @@ Partial Public Class StockEntryForm
             ' For the Coil class, the unit weight is lot weight over lot count, e.g. 1500 / 3 =
             ' 500. A zero count leaves TANI_JUR unassigned. Other classes take the weight from
             ' grid field 11.
-            If WW_KeiKbn = SharedDefinitions.genmJurKeiFl.Coil Then
+            If WW_KeiKbn = FKDef.genmJurKeiFl.Coil Then
                 If CDec(WW_DtTmp.Tables(0).Rows(0)("LOT_INSU")) <> 0 Then
                     WW_LOT_JUR = CDec(WW_DtTmp.Tables(0).Rows(0)("LOT_JUR")) / CDec(WW_DtTmp.Tables(0).Rows(0)("LOT_INSU"))
                     m_MeisaiInput_LotNo.TANI_JUR = WW_LOT_JUR
@@ -238,9 +238,9 @@ Partial Public Class StockEntryForm
 
         Dim WW_FRM As FRM_FK13_ZAIKO = Nothing
 
-        Dim WW_ZaikoList As New List(Of StockCalc.typZaikoCalcInfo)
+        Dim WW_ZaikoList As New List(Of FK13_ZAIKO.typZaikoCalcInfo)
 
-        Dim WW_SpdZaiko As New StockCalc.typZaikoCalcInfo
+        Dim WW_SpdZaiko As New FK13_ZAIKO.typZaikoCalcInfo
 
         Try
             Dim WW_SOUKO_CD As String
@@ -257,23 +257,23 @@ Partial Public Class StockEntryForm
 
             ' m_ZaikoInfo is shared input and output for the dialog. It is reset first so an
             ' earlier selection cannot be read back as this one.
-            StockCalc.m_ZaikoInfo.Initialize()
-            StockCalc.m_ZaikoInfo.KIJUN_YMD = m_KjnDate.ZaikoKjnYmd
-            StockCalc.m_ZaikoInfo.HIN_CD = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(4).Dan, m_SpdInfo.Fld(4).Retu)
-            StockCalc.m_ZaikoInfo.Soukoinfo.SOUKO_CD = WW_SOUKO_CD
-            StockCalc.m_ZaikoInfo.Soukoinfo.SOUKO_RM = WW_SOUKO_RM
-            StockCalc.m_ZaikoInfo.SUNPOU_1 = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(7).Dan, m_SpdInfo.Fld(7).Retu)
-            StockCalc.m_ZaikoInfo.SUNPOU_2 = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(8).Dan, m_SpdInfo.Fld(8).Retu)
-            StockCalc.m_ZaikoInfo.SUNPOU_3 = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(9).Dan, m_SpdInfo.Fld(9).Retu)
-            StockCalc.m_ZaikoInfo.SUNPOU_4 = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(10).Dan, m_SpdInfo.Fld(10).Retu)
-            StockCalc.m_ZaikoInfo.ZaikoUnderZeroDisp = False
-            StockCalc.m_ZaikoInfo.CanSelect = PI_CanSelect
-            StockCalc.m_ZaikoInfo.CanSoukoChange = False
+            FK13_ZAIKO.m_ZaikoInfo.Initialize()
+            FK13_ZAIKO.m_ZaikoInfo.KIJUN_YMD = m_KjnDate.ZaikoKjnYmd
+            FK13_ZAIKO.m_ZaikoInfo.HIN_CD = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(4).Dan, m_SpdInfo.Fld(4).Retu)
+            FK13_ZAIKO.m_ZaikoInfo.Soukoinfo.SOUKO_CD = WW_SOUKO_CD
+            FK13_ZAIKO.m_ZaikoInfo.Soukoinfo.SOUKO_RM = WW_SOUKO_RM
+            FK13_ZAIKO.m_ZaikoInfo.SUNPOU_1 = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(7).Dan, m_SpdInfo.Fld(7).Retu)
+            FK13_ZAIKO.m_ZaikoInfo.SUNPOU_2 = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(8).Dan, m_SpdInfo.Fld(8).Retu)
+            FK13_ZAIKO.m_ZaikoInfo.SUNPOU_3 = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(9).Dan, m_SpdInfo.Fld(9).Retu)
+            FK13_ZAIKO.m_ZaikoInfo.SUNPOU_4 = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(10).Dan, m_SpdInfo.Fld(10).Retu)
+            FK13_ZAIKO.m_ZaikoInfo.ZaikoUnderZeroDisp = False
+            FK13_ZAIKO.m_ZaikoInfo.CanSelect = PI_CanSelect
+            FK13_ZAIKO.m_ZaikoInfo.CanSoukoChange = False
             ' Only a nonzero DATA_NO sets these two values. Otherwise they keep their Initialize
             ' defaults.
             If m_Target.DATA_NO <> 0 Then
-                StockCalc.m_ZaikoInfo.JOGAI_DEN_BNR_CD = "7"
-                StockCalc.m_ZaikoInfo.JOGAI_URI_DATA_NO = m_Target.DATA_NO
+                FK13_ZAIKO.m_ZaikoInfo.JOGAI_DEN_BNR_CD = "7"
+                FK13_ZAIKO.m_ZaikoInfo.JOGAI_URI_DATA_NO = m_Target.DATA_NO
             End If
             ' WW_Cnt is the last row index. When rows can be added, the trailing blank record
             ' block is left out.
@@ -313,7 +313,7 @@ Partial Public Class StockEntryForm
 
                 ' Only records with the same item code as the target row, and a field 31 code of
                 ' 710 to 713, are passed to the list.
-                If StockCalc.m_ZaikoInfo.HIN_CD = WW_SpdZaiko.HIN_CD Then
+                If FK13_ZAIKO.m_ZaikoInfo.HIN_CD = WW_SpdZaiko.HIN_CD Then
                     If WW_HIN_CD = "711" OrElse WW_HIN_CD = "712" OrElse WW_HIN_CD = "710" OrElse WW_HIN_CD = "713" Then
                         WW_ZaikoList.Add(WW_SpdZaiko)
                     End If
@@ -330,11 +330,11 @@ Partial Public Class StockEntryForm
 
             ' Dimensions are copied only when a row was picked and picking was allowed.
             ' SpdInput_On_Sunpou then reprocesses the changed row.
-            If StockCalc.m_ZaikoInfo.IsSelected = True And StockCalc.m_ZaikoInfo.CanSelect = True Then
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(7).Dan, m_SpdInfo.Fld(7).Retu, StockCalc.m_ZaikoInfo.SUNPOU_1, False)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(8).Dan, m_SpdInfo.Fld(8).Retu, StockCalc.m_ZaikoInfo.SUNPOU_2, False)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(9).Dan, m_SpdInfo.Fld(9).Retu, StockCalc.m_ZaikoInfo.SUNPOU_3, False)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(10).Dan, m_SpdInfo.Fld(10).Retu, StockCalc.m_ZaikoInfo.SUNPOU_4, False)
+            If FK13_ZAIKO.m_ZaikoInfo.IsSelected = True And FK13_ZAIKO.m_ZaikoInfo.CanSelect = True Then
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(7).Dan, m_SpdInfo.Fld(7).Retu, FK13_ZAIKO.m_ZaikoInfo.SUNPOU_1, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(8).Dan, m_SpdInfo.Fld(8).Retu, FK13_ZAIKO.m_ZaikoInfo.SUNPOU_2, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(9).Dan, m_SpdInfo.Fld(9).Retu, FK13_ZAIKO.m_ZaikoInfo.SUNPOU_3, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(10).Dan, m_SpdInfo.Fld(10).Retu, FK13_ZAIKO.m_ZaikoInfo.SUNPOU_4, False)
                 SpdInput_On_Sunpou(PI_FirstRow, True, True)
             End If
 

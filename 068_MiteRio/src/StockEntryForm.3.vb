@@ -1,22 +1,22 @@
-Imports MiteRio.AppCore
-Imports DenkuLookup
+Imports MiteRio.FK01
+Imports FK07
 Imports GrapeCity.Framework.InputMan.v34
 Imports OrderLookup
-Imports FK03Nsk
+Imports SlipLookup
 Imports System.ComponentModel
 Imports FarPoint.Win.Spread
 Imports FarPoint.Win
 Imports FarPoint.Win.Spread.CellType
 Imports GrapeCity.Win.Editors
 Imports GrapeCity.Framework.Win
-Imports MiteRio.SharedDefinitions
+Imports MiteRio.FKDef
 
 ''' <summary>
 ''' 入出庫入力
 ''' </summary>
 ''' <remarks></remarks>
 Partial Public Class StockEntryForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
     '*********************************************
     '共通定数/共通変数の定義
@@ -81,14 +81,14 @@ Partial Public Class StockEntryForm
             With m_Kengen
                 ' Rights are read here, before Load, because Load picks the starting mode from
                 ' them.
-                .Syokai = AppCore.FK01_Kengen_CanSyokai(-1) '-1（照会可）
-                .Add = AppCore.FK01_Kengen_CanAdd(-1) '-1（追加可）
-                .Edit = AppCore.FK01_Kengen_CanEdit(-1) '-1（変更可）
-                .Delete = AppCore.FK01_Kengen_CanDelete(-1) '-1（削除可）
+                .Syokai = FK01.FK01_Kengen_CanSyokai(-1) '-1（照会可）
+                .Add = FK01.FK01_Kengen_CanAdd(-1) '-1（追加可）
+                .Edit = FK01.FK01_Kengen_CanEdit(-1) '-1（変更可）
+                .Delete = FK01.FK01_Kengen_CanDelete(-1) '-1（削除可）
             End With
 
             'サブコマンドレイヤクラスの生成
-            _nskData = New InOutService(AppCore.gcnnMain)
+            _nskData = New CLS_D41_Nsk(FK01.gcnnMain)
 
             'タイトルメニューの表示
             Me.titleMenu.Visible = True
@@ -127,7 +127,7 @@ Partial Public Class StockEntryForm
 
         Try
             'アクティブPG更新
-            nRet = AppCore.FK01_UpdateActivePG(AppCore.gstrPgID, Me.Handle, sErrMsg)
+            nRet = FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, sErrMsg)
 
             ' Only a negative result stops loading; zero and positive results continue.
             If nRet < 0 Then Exit Sub
@@ -136,7 +136,7 @@ Partial Public Class StockEntryForm
             If nRet <> 0 Then Exit Sub
 
             'スプレッドの列幅を復元
-            nRet = Com05.Com05_IniGet(AppCore.gstrMyPgIniFullPath, Me.Name, "spdWidth", sLblDat)
+            nRet = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "spdWidth", sLblDat)
             If nRet = 0 Then
                 ' The saved string ends with a comma, so the last element is empty and IsNumeric
                 ' skips it. For example, "80,120," gives column 0 a width of 80 and column 1 a
@@ -153,7 +153,7 @@ Partial Public Class StockEntryForm
             If nRet <> 0 Then Exit Sub
 
             '伝区マスタ「NSK」をセット
-            nRet = DenkuLookup.FK07_SetDenkuLst(
+            nRet = FK07.FK07_SetDenkuLst(
                     "7", m_DenkuNskAll, Nothing, sErrMsg, 1, "", False
                     )
             ' Code 15 gets its own message. For other errors, any text the call left in sErrMsg is
@@ -169,14 +169,14 @@ Partial Public Class StockEntryForm
             End If
 
             '品種マスタをセット
-            nRet = DenkuLookup.FK07_SetHinsyuLst(
+            nRet = FK07.FK07_SetHinsyuLst(
                 "7", m_Hinsyu, Me.cboEditor_Hinsyu, sErrMsg, "", True
                 )
             ' Unlike the slip-type list above, only a negative result stops loading here.
             If nRet < 0 Then Exit Sub
 
             '単位マスタをセット
-            nRet = DenkuLookup.FK07_SetTaniLst(m_Tani, Me.cboEditor_Tani, sErrMsg, "", True)
+            nRet = FK07.FK07_SetTaniLst(m_Tani, Me.cboEditor_Tani, sErrMsg, "", True)
             If nRet < 0 Then Exit Sub
 
             ' StartUpSysYmd must be set before FK01_GetSaiban below, which takes it as the base
@@ -184,7 +184,7 @@ Partial Public Class StockEntryForm
             With m_KjnDate
                 .Initialize()
                 '起動時システム日付＆初期表示用デフォルト伝票日付取得（対象範囲：全画面）
-                .StartUpSysYmd = AppCore.gcnnMain.GetSvrTime(True)
+                .StartUpSysYmd = FK01.gcnnMain.GetSvrTime(True)
                 'クロス監視用：0056 伝票日付をデフォルト（起動時のシステム日付）にする改修
                 .DefaultDenYmd = .StartUpSysYmd
             End With
@@ -197,13 +197,13 @@ Partial Public Class StockEntryForm
 
 
             ' m_sKnskInitJigyouCd is filled only under this setting and otherwise stays empty.
-            If AppCore.gunyKNSK_INIT_JIGYOU = SharedDefinitions.genmKnskInitJigyou.LoginJigyou Then
-                m_sKnskInitJigyouCd = AppCore.gstrInpJigyou
+            If FK01.gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
+                m_sKnskInitJigyouCd = FK01.gstrInpJigyou
             End If
 
             '管理用採番情報の取得
             With m_Saiban
-                nRet = AppCore.FK01_GetSaiban(
+                nRet = FK01.FK01_GetSaiban(
                     False,
                     "7",
                     m_KjnDate.StartUpSysYmd,
@@ -244,7 +244,7 @@ Partial Public Class StockEntryForm
 
 
             '前回起動時の状態を復元
-            nRet = Com05.Com05_IniGet(AppCore.gstrMyPgIniFullPath, Me.Name, "WindowState", sLblDat)
+            nRet = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", sLblDat)
             If nRet = 0 AndAlso
             IsNumeric(sLblDat) Then
                 ' The saved value is the numeric FormWindowState: 0 Normal, 1 Minimized, 2
@@ -258,22 +258,22 @@ Partial Public Class StockEntryForm
                         Me.WindowState = FormWindowState.Maximized
                     Case Else
                         'ウィンドウの位置ｆｒｏｍ、ｔｏｐを復元
-                        nRet = Com05.Com05_IniGet(AppCore.gstrMyPgIniFullPath, Me.Name, "GamenLeft", sLblDat)
+                        nRet = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", sLblDat)
                         If nRet = 0 AndAlso
                         IsNumeric(sLblDat) Then
                             Me.Left = CInt(sLblDat)
                         End If
-                        nRet = Com05.Com05_IniGet(AppCore.gstrMyPgIniFullPath, Me.Name, "GamenTop", sLblDat)
+                        nRet = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", sLblDat)
                         If nRet = 0 AndAlso
                         IsNumeric(sLblDat) Then
                             Me.Top = CInt(sLblDat)
                         End If
-                        nRet = Com05.Com05_IniGet(AppCore.gstrMyPgIniFullPath, Me.Name, "GamenWidth", sLblDat)
+                        nRet = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", sLblDat)
                         If nRet = 0 AndAlso
                         IsNumeric(sLblDat) Then
                             Me.Width = CInt(sLblDat)
                         End If
-                        nRet = Com05.Com05_IniGet(AppCore.gstrMyPgIniFullPath, Me.Name, "GamenHeight", sLblDat)
+                        nRet = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", sLblDat)
                         If nRet = 0 AndAlso
                         IsNumeric(sLblDat) Then
                             Me.Height = CInt(sLblDat)
@@ -283,7 +283,7 @@ Partial Public Class StockEntryForm
 
 
             '前回起動時の「初期処理区分」選択状態を復元
-            nRet = Com05.Com05_IniGet(AppCore.gstrMyPgIniFullPath, Me.Name, "InitSyoriKbnIdx", sLblDat)
+            nRet = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "InitSyoriKbnIdx", sLblDat)
             If nRet = 0 AndAlso
             IsNumeric(sLblDat) Then
                 ' A missing or non-numeric entry leaves the field default of 1. A numeric value
@@ -303,9 +303,9 @@ Partial Public Class StockEntryForm
 
 
             '受払台帳照会の権限区分を取得
-            nRet = AppCore.FK01_GetKengen(
+            nRet = FK01.FK01_GetKengen(
                 C_JYUDSP_PGID,
-                AppCore.gstrInpMan,
+                FK01.gstrInpMan,
                 _orderDisplayPermissionKind,
                 sErrMsg
                 )
@@ -330,18 +330,18 @@ Partial Public Class StockEntryForm
             ' Quick-edit start needs exactly four parameters: a numeric caller window handle in
             ' element 1, the literal "即時修正" in element 2 and a numeric caller row in element 3. It
             ' also needs edit or inquiry rights, and it takes priority over add mode.
-            If AppCore.gstrAddParam.Length = 4 AndAlso
-                IsNumeric(AppCore.gstrAddParam(1)) AndAlso
-                AppCore.gstrAddParam(2) = "即時修正" AndAlso
-                IsNumeric(AppCore.gstrAddParam(3)) AndAlso
+            If FK01.gstrAddParam.Length = 4 AndAlso
+                IsNumeric(FK01.gstrAddParam(1)) AndAlso
+                FK01.gstrAddParam(2) = "即時修正" AndAlso
+                IsNumeric(FK01.gstrAddParam(3)) AndAlso
                 (m_Kengen.Edit Or m_Kengen.Syokai) Then
                 '即時修正からの起動
 
                 '呼出元のウィンドウハンドル
-                m_Yobidasimoto_Handle = CInt(AppCore.gstrAddParam(1))
+                m_Yobidasimoto_Handle = CInt(FK01.gstrAddParam(1))
 
                 '変更モード・入力チェックの実行(引数「呼び出し元の行番号」)
-                SubModeQuickEdit_2(CInt(AppCore.gstrAddParam(3)))
+                SubModeQuickEdit_2(CInt(FK01.gstrAddParam(3)))
 
             ElseIf m_Kengen.Add Then
 
@@ -444,17 +444,17 @@ Partial Public Class StockEntryForm
         ' Any exception is swallowed, so closing is never blocked. Settings after the failing call
         ' are not written.
         Try
-            FK03Nsk.EndSansyo()
+            SlipLookup.EndSansyo()
             OrderLookup.EndSansyo()
 
-            AppCore.FK01_WriteOpeLog("終了", "")
+            FK01.FK01_WriteOpeLog("終了", "")
 
             'ウィンドウの状態を保持
-            Com05.Com05_IniSet(AppCore.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))
-            Com05.Com05_IniSet(AppCore.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
-            Com05.Com05_IniSet(AppCore.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
-            Com05.Com05_IniSet(AppCore.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
-            Com05.Com05_IniSet(AppCore.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
 
             'スプレッドの列幅を保存
             If m_saveSpdWidth Then
@@ -465,11 +465,11 @@ Partial Public Class StockEntryForm
                     sSpdWidth = sSpdWidth &
                     ItemSpread.ActiveSheet.Columns(i).Width & ","
                 Next
-                Com05.Com05_IniSet(AppCore.gstrMyPgIniFullPath, Me.Name, "spdWidth", sSpdWidth)
+                Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "spdWidth", sSpdWidth)
             End If
 
             '前回起動時の「初期処理区分」選択状態を保持
-            Com05.Com05_IniSet(AppCore.gstrMyPgIniFullPath, Me.Name, "InitSyoriKbnIdx", CStr(m_nInitSyoriKbnIdx))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "InitSyoriKbnIdx", CStr(m_nInitSyoriKbnIdx))
 
 
             ' The handle is non-zero only when the form was started from quick edit.
@@ -477,7 +477,7 @@ Partial Public Class StockEntryForm
                 '呼出元画面を前面に表示
                 Dim nRet As Integer
                 Dim sErrMsg As String = ""
-                nRet = AppCore.FK01_FncToTopGamenEx(New IntPtr(m_Yobidasimoto_Handle), sErrMsg)
+                nRet = FK01.FK01_FncToTopGamenEx(New IntPtr(m_Yobidasimoto_Handle), sErrMsg)
             End If
         Catch ex As Exception
         End Try
@@ -614,7 +614,7 @@ Partial Public Class StockEntryForm
             txtTekiNm2.KeyDown,
             cboSyoriKbn.KeyDown
 
-        If (ControlDefaults.GetCustomControlIsDroppedDown(sender) = False) Then
+        If (CtlDef.GetCustomControlIsDroppedDown(sender) = False) Then
             Select Case e.KeyCode
                 Case Keys.Enter
                     e.Handled = True
@@ -700,7 +700,7 @@ Partial Public Class StockEntryForm
         ByVal e As System.Windows.Forms.KeyEventArgs) _
         Handles cboEditor_Hinsyu.KeyDown
 
-        If (ControlDefaults.GetCustomControlIsDroppedDown(sender) = False) Then
+        If (CtlDef.GetCustomControlIsDroppedDown(sender) = False) Then
 
             Select Case e.KeyCode
                 Case Keys.Back, Keys.Delete
@@ -736,7 +736,7 @@ Partial Public Class StockEntryForm
         Handles txtDenNo.KeyDown
 
         '帳票検索の戻り値を保持するクラスインスタンス
-        Dim selDatas As New List(Of FK03Nsk.gtypFK03Nsk)
+        Dim selDatas As New List(Of SlipLookup.SlipRecord)
         Dim nRet As Integer
 
         Select Case e.KeyCode
@@ -748,26 +748,26 @@ Partial Public Class StockEntryForm
                     e.Handled = True
                     txtDenNo_Validating(sender, Nothing)
                     If Trim(txtDenNo.Text) = "" Then
-                        nRet = FK03Nsk.ShowSansyo(Me, selDatas, False, False, FK03Nsk.genmFK03NskInitialCond_LogData.OutOfUse)
+                        nRet = SlipLookup.ShowSansyo(Me, selDatas, False, False, SlipLookup.genmFK03NskInitialCond_LogData.OutOfUse)
 
                         '呼び出し元画面のＴｏＰ移動として、活性を保っておかないと、参照画面が消えないうちに、
                         '親画面に移動してしまうので、利用者に違和感を与える。保険的な意味で残す
-                        AppCore.FK01_FncToTopGamen(Me.Handle, "")
+                        FK01.FK01_FncToTopGamen(Me.Handle, "")
 
                         If nRet = 0 Then
-                            Dim sDat As FK03Nsk.gtypFK03Nsk
+                            Dim sDat As SlipLookup.SlipRecord
                             ' A result of 0 is taken to mean at least one row was chosen. Only the
                             ' first row is used.
                             sDat = selDatas(0)
-                            txtDenNo.Text = CStr(sDat.DEN_NO)
+                            txtDenNo.Text = CStr(sDat.SlipNo)
                             ' Modified is cleared after each value is set in code so
                             ' ModifiedChanged does not enable the update button.
                             txtDenNo.Modified = False
                             cboSyoriKbn.SelectedIndex = GetSyoriKbnIdx(sDat.DENKU_CD)
                             ChangeSoukoVisible(sDat.DENKU_CD)
-                            txtNyuSoukoCd.Text = sDat.NYUSOUKO_CD
+                            txtNyuSoukoCd.Text = sDat.InWarehouseCode
                             txtNyuSoukoCd.Modified = False
-                            lblNyuSoukoRm.Text = sDat.NYUSOUKO_RM
+                            lblNyuSoukoRm.Text = sDat.InWarehouseName
                             txtSyuSoukoCd.Text = sDat.SYUSOUKO_CD
                             txtSyuSoukoCd.Modified = False
                             lblSyuSoukoRm.Text = sDat.SYUSOUKO_RM
@@ -808,26 +808,26 @@ Partial Public Class StockEntryForm
                 ' A read-only slip number ignores Space and F4 without marking the key as handled.
                 If txtDenNo.ReadOnly Then Exit Sub
                 e.Handled = True
-                nRet = FK03Nsk.ShowSansyo(Me, selDatas, False, False, FK03Nsk.genmFK03NskInitialCond_LogData.OutOfUse)
+                nRet = SlipLookup.ShowSansyo(Me, selDatas, False, False, SlipLookup.genmFK03NskInitialCond_LogData.OutOfUse)
 
                 '呼び出し元画面のＴｏＰ移動として、活性を保っておかないと、参照画面が消えないうちに、
                 '親画面に移動してしまうので、利用者に違和感を与える。保険的な意味で残す
-                AppCore.FK01_FncToTopGamen(Me.Handle, "")
+                FK01.FK01_FncToTopGamen(Me.Handle, "")
 
                 If nRet = 0 Then
-                    txtDenNo.Text = CStr(selDatas(0).DEN_NO)
+                    txtDenNo.Text = CStr(selDatas(0).SlipNo)
                     txtDenNo.Modified = False
 
                     ' In Add_2 only the slip number is taken from the lookup. Slip type,
                     ' warehouses and the target data number keep their current values.
                     If m_Mode <> MyMode.Add_2 Then
-                        Dim sDat As FK03Nsk.gtypFK03Nsk
+                        Dim sDat As SlipLookup.SlipRecord
                         sDat = selDatas(0)
                         cboSyoriKbn.SelectedIndex = GetSyoriKbnIdx(sDat.DENKU_CD)
                         ChangeSoukoVisible(sDat.DENKU_CD)
-                        txtNyuSoukoCd.Text = sDat.NYUSOUKO_CD
+                        txtNyuSoukoCd.Text = sDat.InWarehouseCode
                         txtNyuSoukoCd.Modified = False
-                        lblNyuSoukoRm.Text = sDat.NYUSOUKO_RM
+                        lblNyuSoukoRm.Text = sDat.InWarehouseName
                         txtSyuSoukoCd.Text = sDat.SYUSOUKO_CD
                         txtSyuSoukoCd.Modified = False
                         lblSyuSoukoRm.Text = sDat.SYUSOUKO_RM

@@ -1,10 +1,10 @@
 Option Strict On
 Option Explicit On
 
-Imports MiteRio.SharedDefinitions
+Imports MiteRio.FKDef
 
 Partial Public Class StockEntryForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
 #Region " 画面固有定義 "
 
@@ -38,7 +38,7 @@ Partial Public Class StockEntryForm
 
     Private Structure typSaiban
         Dim DATA_NO As Integer
-        Dim SAIBANHOU As SharedDefinitions.genmSaibanHou
+        Dim SAIBANHOU As FKDef.genmSaibanHou
         Dim DEN_NO As Integer
         Dim MIN_NO As Integer
         Dim MAX_NO As Integer
@@ -334,7 +334,7 @@ Partial Public Class StockEntryForm
             '【次の伝票へ移動】    1
 
             Dim intRtn As Integer
-            Dim typList As New List(Of InOutService.StockHeaderRecord)
+            Dim typList As New List(Of CLS_D41_Nsk.gtypNskHd)
             Dim strSql As New System.Text.StringBuilder
             Dim ds As DataSet = Nothing
 

@@ -4,7 +4,7 @@ Imports System.ComponentModel
 Imports GrapeCity.Win.Editors
 
 Partial Public Class StockEntryForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
     '****************************************************************************
     '機能      :入出庫入力_入力
@@ -30,14 +30,14 @@ Partial Public Class StockEntryForm
     Private Sub txtDenNo_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtDenNo.Validating
         Dim sMsg As String = ""
         Dim lngRtn As Integer
-        Dim alHeadRec As New List(Of InOutService.StockHeaderRecord)
+        Dim alHeadRec As New List(Of CLS_D41_Nsk.gtypNskHd)
 
         ' Runs only for a changed slip number; the flag is cleared at the end so leaving the field
         ' again does not repeat the lookup.
         If txtDenNo.Modified Then
 
             Select Case m_Mode
-                Case MyMode.Edit_1, MyMode.Ref_1
+                Case MyMode.Edit_1, MyMode.Delete_1
                     If txtDenNo.Text <> "" Then
 
                         '検索キーセット
@@ -179,7 +179,7 @@ Partial Public Class StockEntryForm
                         If Trim(txtNyuSoukoCd.Text) = "" Then
                             'フォーカスは移さず、倉庫検索画面を呼び出す
                             e.Handled = True
-                            If FK02_Search_Souko(txtNyuSoukoCd.Text, True, UsageKind.SiyoOn, m_sKnskInitJigyouCd) = 0 Then
+                            If FK02_Search_Souko(txtNyuSoukoCd.Text, True, FK02Siyokbn.SiyoOn, m_sKnskInitJigyouCd) = 0 Then
                                 '取得した情報を表示
                                 Call SetSoukoStruct(gusrFK02_Souko, m_NyuSouko)
                                 With m_NyuSouko
@@ -212,7 +212,7 @@ Partial Public Class StockEntryForm
                 If m_Mode = MyMode.Add_1 Then
                     If cboSyoriKbn.SelectedIndex = 1 OrElse cboSyoriKbn.SelectedIndex = 3 Then
                         e.Handled = True
-                        If FK02_Search_Souko(txtNyuSoukoCd.Text, True, UsageKind.SiyoOn, m_sKnskInitJigyouCd) = 0 Then
+                        If FK02_Search_Souko(txtNyuSoukoCd.Text, True, FK02Siyokbn.SiyoOn, m_sKnskInitJigyouCd) = 0 Then
                             '取得した情報を表示
                             Call SetSoukoStruct(gusrFK02_Souko, m_NyuSouko)
                             With m_NyuSouko
@@ -234,7 +234,7 @@ Partial Public Class StockEntryForm
     Private Sub txtNyuSoukoCd_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtNyuSoukoCd.Validating
         If txtNyuSoukoCd.Modified Then
             If txtNyuSoukoCd.Text <> "" Then
-                If FK02_Search_Souko(txtNyuSoukoCd.Text, False, UsageKind.SiyoOn, "") = 0 Then
+                If FK02_Search_Souko(txtNyuSoukoCd.Text, False, FK02Siyokbn.SiyoOn, "") = 0 Then
                     Call SetSoukoStruct(gusrFK02_Souko, m_NyuSouko)
                     With m_NyuSouko
                         txtNyuSoukoCd.Text = .SOUKO_CD
@@ -268,7 +268,7 @@ Partial Public Class StockEntryForm
                         If Trim(txtSyuSoukoCd.Text) = "" Then
                             'フォーカスは移さず、倉庫検索画面を呼び出す
                             e.Handled = True
-                            If FK02_Search_Souko(txtSyuSoukoCd.Text, True, UsageKind.SiyoOn, m_sKnskInitJigyouCd) = 0 Then
+                            If FK02_Search_Souko(txtSyuSoukoCd.Text, True, FK02Siyokbn.SiyoOn, m_sKnskInitJigyouCd) = 0 Then
                                 '取得した情報を表示
                                 Call SetSoukoStruct(gusrFK02_Souko, m_SyuSouko)
                                 With m_SyuSouko
@@ -300,7 +300,7 @@ Partial Public Class StockEntryForm
                 If m_Mode = MyMode.Add_1 Then
                     If cboSyoriKbn.SelectedIndex = 2 OrElse cboSyoriKbn.SelectedIndex = 3 Then
                         e.Handled = True
-                        If FK02_Search_Souko(txtSyuSoukoCd.Text, True, UsageKind.SiyoOn, m_sKnskInitJigyouCd) = 0 Then
+                        If FK02_Search_Souko(txtSyuSoukoCd.Text, True, FK02Siyokbn.SiyoOn, m_sKnskInitJigyouCd) = 0 Then
                             '取得した情報を表示
                             Call SetSoukoStruct(gusrFK02_Souko, m_SyuSouko)
                             With m_SyuSouko
@@ -319,7 +319,7 @@ Partial Public Class StockEntryForm
     Private Sub txtSyuSoukoCd_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtSyuSoukoCd.Validating
         If txtSyuSoukoCd.Modified Then
             If txtSyuSoukoCd.Text <> "" Then
-                If FK02_Search_Souko(txtSyuSoukoCd.Text, False, UsageKind.SiyoOn, "") = 0 Then
+                If FK02_Search_Souko(txtSyuSoukoCd.Text, False, FK02Siyokbn.SiyoOn, "") = 0 Then
                     Call SetSoukoStruct(gusrFK02_Souko, m_SyuSouko)
                     With m_SyuSouko
                         txtSyuSoukoCd.Text = .SOUKO_CD
@@ -371,7 +371,7 @@ Partial Public Class StockEntryForm
             Case Windows.Forms.Keys.F4
 
                 e.Handled = True
-                If FK02_Search_Tanto(txtTanCd.Text, True, UsageKind.SiyoOn, "", m_sKnskInitJigyouCd) = 0 Then
+                If FK02_Search_Tanto(txtTanCd.Text, True, FK02Siyokbn.SiyoOn, "", m_sKnskInitJigyouCd) = 0 Then
                     ' Only a different pick enables the update button; picking the same code again
                     ' leaves it as it was.
                     If txtTanCd.Text <> gusrFK02_Tanto.TAN_CD Then
@@ -397,7 +397,7 @@ Partial Public Class StockEntryForm
             If txtTanCd.Text <> "" Then
                 ' A typed code is looked up with empty strings where the F4 search passes
                 ' m_sKnskInitJigyouCd, and this path never enables the update button.
-                If FK02_Search_Tanto(txtTanCd.Text, False, UsageKind.SiyoOn, "", "") = 0 Then
+                If FK02_Search_Tanto(txtTanCd.Text, False, FK02Siyokbn.SiyoOn, "", "") = 0 Then
                     m_Tanto = gusrFK02_Tanto
                     With m_Tanto
                         txtTanCd.Text = .TAN_CD

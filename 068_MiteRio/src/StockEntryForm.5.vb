@@ -1,5 +1,5 @@
 Partial Public Class StockEntryForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
 
 #Region "テキストエディタ　イベント"
@@ -18,7 +18,8 @@ Partial Public Class StockEntryForm
         ' in the editor when the key was pressed.
         Dim sSyoCdTop As String = txtEditorStr_Cd.Text
 
-        Dim uTyuMei As OrderLookup.OrderInfo = New OrderLookup.OrderInfo
+        Dim uTyuMei As OrderLookup.OrderRecord = New OrderLookup.OrderRecord
+        Dim lstJyu As New List(Of OrderLookup.OrderRecord)
         Dim bIsCellEditableState As Boolean = False
 
         Try
@@ -47,8 +48,8 @@ Partial Public Class StockEntryForm
                     Select Case CInt(txtEditorStr_Cd.Tag)
                         Case 2
                             'ロット
-                            Dim uLotInfo As LotSelection.SelectedLot
-                            uLotInfo = New LotSelection.SelectedLot
+                            Dim uLotInfo As FK13Lot.gtypFK13SelLot
+                            uLotInfo = New FK13Lot.gtypFK13SelLot
                             e.Handled = True
 
                             ' F3 passes True as the fourth argument, and F4/Space pass False. Both
@@ -82,8 +83,8 @@ Partial Public Class StockEntryForm
                                 '商品区分がセット、且つスペースキーの場合、ロット入力は「未使用欄」となり、何もしない
                             Else
 
-                                Dim uLotInfo As LotSelection.SelectedLot
-                                uLotInfo = New LotSelection.SelectedLot
+                                Dim uLotInfo As FK13Lot.gtypFK13SelLot
+                                uLotInfo = New FK13Lot.gtypFK13SelLot
                                 e.Handled = True
 
                                 ' For product kind 711 the editable flag passed to the box is
@@ -111,16 +112,16 @@ Partial Public Class StockEntryForm
                             e.Handled = True
 
                             'p1.画面内で直前に入力した商品コードをワークの値として検索条件にする処理
-                            ItemMasterRecords.gusrFK02_HinCdTop = sSyoCdTop
+                            FK02.gusrFK02_HinCdTop = sSyoCdTop
 
                             ' The search is limited to the initial office code
                             ' m_sKnskInitJigyouCd.
-                            nRes = ItemMasterRecords.FK02_Search_Hin(txtEditorStr_Cd.Text, True, ItemMasterRecords.UsageKind.SiyoOn, "", "", m_sKnskInitJigyouCd, 1, 0, 0, 0, 0, 0, 0)
+                            nRes = FK02.FK02_Search_Hin(txtEditorStr_Cd.Text, True, FK02.FK02Siyokbn.SiyoOn, "", "", m_sKnskInitJigyouCd, 1, 0, 0, 0, 0, 0, 0)
 
                             If nRes = 0 Then
-                                m_MeisaiInput_Hin = ItemMasterRecords.gusrFK02_Hin
+                                m_MeisaiInput_Hin = FK02.gusrFK02_Hin
                                 With txtEditorStr_Cd
-                                    .Text = ItemMasterRecords.gusrFK02_Hin.HIN_CD
+                                    .Text = FK02.gusrFK02_Hin.HIN_CD
                                     .Modified = True
                                 End With
 
@@ -134,9 +135,10 @@ Partial Public Class StockEntryForm
 
                             ' Order lines are shown only when the order entry permission allows
                             ' both use and inquiry.
-                            nRes = OrderLookup.ShowSansyo(Me, "", False, CType(130, OrderLookup.genmFK03JyuMei_JyuStateBit), OrderLookup.genmFK03JyuMei_SyukkaFlBit.Any, uTyuMei, AppCore.FK01_Kengen_CanUse(_orderDisplayPermissionKind) And AppCore.FK01_Kengen_CanSyokai(_orderDisplayPermissionKind), "", 0, "", False)
+                            nRes = OrderLookup.ShowSansyo(Me, lstJyu, OrderLookup.genmFK03InitialCond_SyukkaFl.Any, False, FK01.FK01_Kengen_CanUse(_orderDisplayPermissionKind) And FK01.FK01_Kengen_CanSyokai(_orderDisplayPermissionKind))
+                            If nRes = 0 Then uTyuMei = lstJyu(0)
                             ' Called whether a line was picked or the lookup was cancelled.
-                            AppCore.FK01_FncToTopGamen(Me.Handle, "")
+                            FK01.FK01_FncToTopGamen(Me.Handle, "")
 
                             If nRes = 0 Then
                                 m_MeisaiInput_JLineNo = uTyuMei
@@ -200,11 +202,11 @@ Partial Public Class StockEntryForm
                                     ' Unlike the F4/Space and empty-Enter searches, this check
                                     ' passes False and no office code. A typed code is looked up
                                     ' without the initial office restriction.
-                                    nRes = ItemMasterRecords.FK02_Search_Hin(txtEditorStr_Cd.Text, False, ItemMasterRecords.UsageKind.SiyoOn, "", "", "", 1, 0, 0, 0, 0, 0, 0)
+                                    nRes = FK02.FK02_Search_Hin(txtEditorStr_Cd.Text, False, FK02.FK02Siyokbn.SiyoOn, "", "", "", 1, 0, 0, 0, 0, 0, 0)
                                     If nRes = 0 Then
-                                        m_MeisaiInput_Hin = ItemMasterRecords.gusrFK02_Hin
+                                        m_MeisaiInput_Hin = FK02.gusrFK02_Hin
                                         With txtEditorStr_Cd
-                                            .Text = ItemMasterRecords.gusrFK02_Hin.HIN_CD
+                                            .Text = FK02.gusrFK02_Hin.HIN_CD
                                             .Modified = True
                                         End With
 
@@ -227,14 +229,14 @@ Partial Public Class StockEntryForm
                                 e.Handled = True
 
                                 'p1.画面内で直前に入力した商品コードをワークの値として検索条件にする処理
-                                ItemMasterRecords.gusrFK02_HinCdTop = sSyoCdTop
+                                FK02.gusrFK02_HinCdTop = sSyoCdTop
 
-                                nRes = ItemMasterRecords.FK02_Search_Hin(txtEditorStr_Cd.Text, True, ItemMasterRecords.UsageKind.SiyoOn, "", "", m_sKnskInitJigyouCd, 1, 0, 0, 0, 0, 0, 0)
+                                nRes = FK02.FK02_Search_Hin(txtEditorStr_Cd.Text, True, FK02.FK02Siyokbn.SiyoOn, "", "", m_sKnskInitJigyouCd, 1, 0, 0, 0, 0, 0, 0)
 
                                 If nRes = 0 Then
-                                    m_MeisaiInput_Hin = ItemMasterRecords.gusrFK02_Hin
+                                    m_MeisaiInput_Hin = FK02.gusrFK02_Hin
                                     With txtEditorStr_Cd
-                                        .Text = ItemMasterRecords.gusrFK02_Hin.HIN_CD
+                                        .Text = FK02.gusrFK02_Hin.HIN_CD
                                         .Modified = True
                                     End With
 
@@ -328,26 +330,26 @@ Partial Public Class StockEntryForm
                             sHinKbn = SpdComm.GetCellValue_String(spd1_Main, nRow + m_SpdInfo.Fld(31).Dan, m_SpdInfo.Fld(31).Retu)
                             If sHinKbn = "790" Then
                                 '摘要
-                                Dim uHin As ItemMasterRecords.gtypTekiyou_Rec
+                                Dim uHin As FK02.gtypTekiyou_Rec
 
-                                nRes = ItemMasterRecords.FK02_Search_Tekiyou(txtTekiCd.Text, True)
+                                nRes = FK02.FK02_Search_Tekiyou(txtTekiCd.Text, True)
                                 If nRes = 0 Then
 
                                     ' Compares the remark code in the text box with the found
                                     ' code. A different remark enables the update button.
-                                    If txtTekiCd.Text <> ItemMasterRecords.gusrFK02_Tekiyou.TEKI_CD Then
+                                    If txtTekiCd.Text <> FK02.gusrFK02_Tekiyou.TEKI_CD Then
                                         '直前の検索結果と異なる場合
                                         Me.ChangeKosinBtnStateToCanUse()
                                     End If
 
-                                    uHin = ItemMasterRecords.gusrFK02_Tekiyou
+                                    uHin = FK02.gusrFK02_Tekiyou
 
                                     ' Runs before the name cell is written directly, so the editor
                                     ' reflects the cell as it stood before the remark name is set.
                                     Me.EditorUpdateFromCell()
 
                                     '摘要名称を商品名に設定
-                                    SpdComm.SetCellValue_String(spd1_Main, nRow + m_SpdInfo.Fld(5).Dan, m_SpdInfo.Fld(5).Retu, ItemMasterRecords.gusrFK02_Tekiyou.TEKI_NM1 & ItemMasterRecords.gusrFK02_Tekiyou.TEKI_NM2, True)
+                                    SpdComm.SetCellValue_String(spd1_Main, nRow + m_SpdInfo.Fld(5).Dan, m_SpdInfo.Fld(5).Retu, FK02.gusrFK02_Tekiyou.TEKI_NM1 & FK02.gusrFK02_Tekiyou.TEKI_NM2, True)
 
                                 End If
 
@@ -374,18 +376,18 @@ Partial Public Class StockEntryForm
                             e.Handled = True
                             ' Warehouses are limited to the operator's office code. F4 and Space
                             ' run the same lookup.
-                            nRes = ItemMasterRecords.FK02_Search_Souko(txtEditorStr_Nm.Text, True, ItemMasterRecords.UsageKind.SiyoOn, m_Tanto.JIGYOU_CD)
+                            nRes = FK02.FK02_Search_Souko(txtEditorStr_Nm.Text, True, FK02.FK02Siyokbn.SiyoOn, m_Tanto.JIGYOU_CD)
                             If nRes = 0 Then
                                 ' Initialize clears the earlier warehouse before the new one is
                                 ' set. The stored code and short name are trimmed, while the
                                 ' editor text keeps the code as returned.
                                 With m_MeisaiInput_Souko
                                     .Initialize()
-                                    .Soukoinfo.SOUKO_CD = ItemMasterRecords.gusrFK02_Souko.SOUKO_CD.Trim
-                                    .Soukoinfo.SOUKO_RM = ItemMasterRecords.gusrFK02_Souko.SOUKO_RM.Trim
+                                    .Soukoinfo.SOUKO_CD = FK02.gusrFK02_Souko.SOUKO_CD.Trim
+                                    .Soukoinfo.SOUKO_RM = FK02.gusrFK02_Souko.SOUKO_RM.Trim
                                 End With
                                 With txtEditorStr_Nm
-                                    .Text = ItemMasterRecords.gusrFK02_Souko.SOUKO_CD
+                                    .Text = FK02.gusrFK02_Souko.SOUKO_CD
                                     .Modified = True
                                 End With
 
@@ -403,15 +405,15 @@ Partial Public Class StockEntryForm
 
                             '倉庫
                             e.Handled = True
-                            nRes = ItemMasterRecords.FK02_Search_Souko(txtEditorStr_Nm.Text, True, ItemMasterRecords.UsageKind.SiyoOn, m_Tanto.JIGYOU_CD)
+                            nRes = FK02.FK02_Search_Souko(txtEditorStr_Nm.Text, True, FK02.FK02Siyokbn.SiyoOn, m_Tanto.JIGYOU_CD)
                             If nRes = 0 Then
                                 With m_MeisaiInput_Souko
                                     .Initialize()
-                                    .Soukoinfo.SOUKO_CD = ItemMasterRecords.gusrFK02_Souko.SOUKO_CD.Trim
-                                    .Soukoinfo.SOUKO_RM = ItemMasterRecords.gusrFK02_Souko.SOUKO_RM.Trim
+                                    .Soukoinfo.SOUKO_CD = FK02.gusrFK02_Souko.SOUKO_CD.Trim
+                                    .Soukoinfo.SOUKO_RM = FK02.gusrFK02_Souko.SOUKO_RM.Trim
                                 End With
                                 With txtEditorStr_Nm
-                                    .Text = ItemMasterRecords.gusrFK02_Souko.SOUKO_CD
+                                    .Text = FK02.gusrFK02_Souko.SOUKO_CD
                                     .Modified = True
                                 End With
 
@@ -842,7 +844,7 @@ Partial Public Class StockEntryForm
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub mnuZaiko_Click(sender As System.Object, e As System.EventArgs) Handles mnuZaiko.Click
+    Private Sub mnuZaiko_Click(sender As System.Object, e As System.EventArgs) Handles StockMenuItem.Click
         '在庫一覧表示
         Dim sErrMsg As String = ""
         Try

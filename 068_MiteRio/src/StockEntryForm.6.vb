@@ -6,7 +6,7 @@ Imports FarPoint.Win.Spread.Model
 
 Partial Public Class StockEntryForm
 
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
 #Region "定数宣言"
 

@@ -1,5 +1,5 @@
 Partial Public Class StockEntryForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
 #Region "定型処理"
     ''************************************************************************************************
@@ -36,159 +36,159 @@ Partial Public Class StockEntryForm
             End With
 
             '2)ヘッダー以下に表示する項目(0～)
-            '   ＊.Fld(n)のnはENUMのfldId定義順に０から設定する（i=cINT(fldId.XXXX）
+            '   ＊.Fld(n)のnはENUMのfldId定義順に０から設定する（i=cINT(FieldId.XXXX）
             For i As Integer = 0 To m_SpdInfo.FldCnt_Dsp - 1
                 With m_SpdInfo.Fld(i)
                     .Initialize()
-                    .Nm = CType(i, fldId).ToString
+                    .Nm = CType(i, FieldId).ToString
                     .IsDisp = True
                     .IsSkip = False
                     .CanEditAsNewRow = False
                     Select Case i
-                        Case fldId.CHK
+                        Case FieldId.DelChk
                             .Retu = 0                                                           '列No
                             .Dan = 0                                                            '段No
                             .RowSpan = 2
                             .IsSkip = True                                                      '初期設定
                             .CellStyleNm = C_STYLENAME_CHK
                             .ValueAsNewRow = False
-                        Case fldId.DENKU_CD
+                        Case FieldId.DENKU_RM
                             .Retu = 1
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
                             .CanEditAsNewRow = True
-                        Case fldId.LOT_NO
+                        Case FieldId.LOT_NO
                             .Retu = 2
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
                             .CanEditAsNewRow = True
-                        Case fldId.KISYU
+                        Case FieldId.LOT_RENBAN
                             .Retu = 2
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT_RIGHT
                             .ValueAsNewRow = ""
-                        Case fldId.HIN_CD
+                        Case FieldId.HIN_CD
                             .Retu = 3
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
                             .CanEditAsNewRow = True
-                        Case fldId.KIKAKU
+                        Case FieldId.KIKAKU
                             .Retu = 3
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
-                        Case fldId.HIN_NM1
+                        Case FieldId.HIN_NM1
                             .Retu = 4
                             .Dan = 0
                             .ColSpan = 3
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
-                        Case fldId.SUNPOU_1
+                        Case FieldId.SUNPOU_1
                             .Retu = 4
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_SUNPOU
                             .ValueAsNewRow = 0
-                        Case fldId.SUNPOU_2
+                        Case FieldId.SUNPOU_2
                             .Retu = 5
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_SUNPOU
                             .ValueAsNewRow = 0
-                        Case fldId.SUNPOU_3
+                        Case FieldId.SUNPOU_3
                             .Retu = 6
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_SUNPOU
                             .ValueAsNewRow = 0
-                        Case fldId.SUNPOU_4
+                        Case FieldId.SUNPOU_4
                             .Retu = 7
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_SUNPOU
                             .ValueAsNewRow = 0
-                        Case fldId.TANI_JUR
+                        Case FieldId.TANI_JUR
                             .Retu = 7
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TANIJUR
                             .ValueAsNewRow = 0D
-                        Case fldId.SOUKO_CD
+                        Case FieldId.SOUKO_CD
                             .Retu = 8
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
-                        Case fldId.SOUKO_NM
+                        Case FieldId.SOUKO_RM
                             .Retu = 8
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
-                        Case fldId.G_TANKA_KBN
+                        Case FieldId.G_TANKA_KBN
                             .Retu = 9
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT_MID
                             .ValueAsNewRow = ""
-                        Case fldId.INSU
+                        Case FieldId.INSU
                             .Retu = 10
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_SUR
                             .ValueAsNewRow = 0D
-                        Case fldId.JUR
+                        Case FieldId.JUR
                             .Retu = 10
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_JUR
                             .ValueAsNewRow = 0D
-                        Case fldId.SUR_TANI_NM
+                        Case FieldId.SUR_TANI_NM
                             .Retu = 11
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
-                        Case fldId.NAGASA
+                        Case FieldId.NAGASA
                             .Retu = 12
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_NAGASA
                             .ValueAsNewRow = 0D
-                        Case fldId.NSK_SUR
+                        Case FieldId.SUR
                             .Retu = 12
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_NSK_SUR
                             .ValueAsNewRow = 0D
-                        Case fldId.TANKA
+                        Case FieldId.TANKA
                             .Retu = 13
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TANKA
                             .ValueAsNewRow = 0D
-                        Case fldId.KIN
+                        Case FieldId.KIN
                             .Retu = 14
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_KIN
                             .ValueAsNewRow = 0D
-                        Case fldId.BIKOU
+                        Case FieldId.BIKOU
                             .Retu = 15
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
                             .CanEditAsNewRow = True
-                        Case fldId.MILL_NO
+                        Case FieldId.MILL_NO
                             .Retu = 15
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
-                        Case fldId.BIKOU2
+                        Case FieldId.JYU_NO
                             .Retu = 16
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT_RIGHT
                             .ValueAsNewRow = ""
-                        Case fldId.GYO_NO
+                        Case FieldId.JLINE_NO
                             .Retu = 16
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_INTEGER_HIDE_ZERO
                             .ValueAsNewRow = 0
-                        Case fldId.CHECK_MK
+                        Case FieldId.CHECK_MK
                             .Retu = 17
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_CHK
                             .ValueAsNewRow = False
                             .CanEditAsNewRow = True
-                        Case fldId.HIN_SYU_CD
+                        Case FieldId.HIN_SYU_RM
                             .Retu = 17
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT
@@ -218,86 +218,86 @@ Partial Public Class StockEntryForm
                 End If
                 With m_SpdInfo.Fld(i)
                     .Initialize()
-                    .Nm = CType(i, fldId).ToString
+                    .Nm = CType(i, FieldId).ToString
                     .Retu = lngRetu
                     .Dan = lngDan
                     .IsDisp = False
                     .IsSkip = True
                     .CanEditAsNewRow = False
                     Select Case i
-                        Case fldId.STD_GENKA_HOH
+                        Case FieldId.MEI_SEQ
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = 0
-                        Case fldId.ZAIKO_KANRI_KBN
+                        Case FieldId.JDATA_NO
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = 0
-                        Case fldId.GENKA_KANRI_KBN
+                        Case FieldId.JMEI_SEQ
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = 0
-                        Case fldId.ZAIKO_SYOH_CD
+                        Case FieldId.DENKU_CD
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
-                        Case fldId.ZAIKO_HIN_NM1
+                        Case FieldId.HIN_SYU_CD
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
-                        Case fldId.ZAIKO_BI1
+                        Case FieldId.HIN_SYU_BNR
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
-                        Case fldId.ZAIKO_LOT_NO
+                        Case FieldId.Hin_JIGYOU_CD
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
-                        Case fldId.ZAIKO_YOUHI
+                        Case FieldId.Hin_ZAIKO_YOUHI
                             .CellStyleNm = C_STYLENAME_INTEGER
-                            .ValueAsNewRow = FkDefinitions.InventoryNeedFlag.NotNeed
-                        Case fldId.GENKA_HOU
+                            .ValueAsNewRow = FKDef.genmZaikoYouhi.NotNeed
+                        Case FieldId.Hin_GENKA_HOU
                             .CellStyleNm = C_STYLENAME_INTEGER
-                            .ValueAsNewRow = FkDefinitions.genmGenkaHou.StandardCost
-                        Case fldId.SUR_KANRI_KBN
+                            .ValueAsNewRow = FKDef.genmGenkaHou.StandardCost
+                        Case FieldId.Hin_SUR_KANRI_KBN
                             .CellStyleNm = C_STYLENAME_INTEGER
-                            .ValueAsNewRow = FkDefinitions.genmSurKanriKbn.KanriSur
-                        Case fldId.KNG_HSU_FL
+                            .ValueAsNewRow = FKDef.genmSurKanriKbn.KanriSur
+                        Case FieldId.Hin_KNG_HSU_FL
                             .CellStyleNm = C_STYLENAME_INTEGER
-                            .ValueAsNewRow = FkDefinitions.genmKngHsuFl.Down
-                        Case fldId.STD_TANKA
+                            .ValueAsNewRow = FKDef.genmKngHsuFl.Down
+                        Case FieldId.SurGenTnk_Standard
                             .CellStyleNm = C_STYLENAME_TANKA
                             .ValueAsNewRow = 0D
-                        Case fldId.ZEN_TANKA
+                        Case FieldId.JurGenTnk_Standard
                             .CellStyleNm = C_STYLENAME_TANKA
                             .ValueAsNewRow = 0D
-                        Case fldId.HEIKIN_TANKA
+                        Case FieldId.SurZaikoTnk
                             .CellStyleNm = C_STYLENAME_TANKA
                             .ValueAsNewRow = 0D
-                        Case fldId.SAISIN_TANKA
+                        Case FieldId.JurZaikoTnk
                             .CellStyleNm = C_STYLENAME_TANKA
                             .ValueAsNewRow = 0D
-                        Case fldId.ZA_SYUUNOU_KIJYUNKAGETU
+                        Case FieldId.LotUriCnt
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = 0
-                        Case fldId.ZA_SYUNNOU_KANSAN_SUR
+                        Case FieldId.LotNskCnt
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = 0
-                        Case fldId.ZA_SYUNNOU_KANSAN_JUR
+                        Case FieldId.LotCutCnt
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = 0
-                        Case fldId.ZA_SYUNNOU_KANSAN_MENSEKI
+                        Case FieldId.LotPrdCnt
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = 0
-                        Case fldId.ZA_SYUNNOU_KANSAN_MEZUM
+                        Case FieldId.LotMacCnt
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = 0
-                        Case fldId.ZA_SYUNNOU_KANSAN_TAKA
+                        Case FieldId.Hin_LOT_FL
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = 0
-                        Case fldId.HIJYU
+                        Case FieldId.Kou_HIJYU
                             .CellStyleNm = C_STYLENAME_HIJYU
                             .ValueAsNewRow = 0
-                        Case fldId.METUKE
+                        Case FieldId.Hyo_METUKE
                             .CellStyleNm = C_STYLENAME_METUKE
                             .ValueAsNewRow = 0
-                        Case fldId.JUR_HSU_FL
+                        Case FieldId.Hin_JUR_HSU_FL
                             .CellStyleNm = C_STYLENAME_INTEGER
-                            .ValueAsNewRow = FkDefinitions.genmJurHsuFl.MarumeJis
-                        Case fldId.ZA_SYUNNOU_MINOU_DD
+                            .ValueAsNewRow = FKDef.genmJurHsuFl.MarumeJis
+                        Case FieldId.Kei_JUR_KEI_FL
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = 0
                         Case Else
@@ -346,7 +346,7 @@ Partial Public Class StockEntryForm
             strFuncNav.Clear()
 
             'ショートカットの操作をFormに適用する
-            Call ControlDefaults.SetShortcuts(Me, GcShortcut1, strFuncNav.ToArray, False)
+            Call CtlDef.SetShortcuts(Me, GcShortcut1, strFuncNav.ToArray, False)
 
             SetShortcutsAll = 0
 
@@ -422,15 +422,15 @@ Partial Public Class StockEntryForm
             PO_ErrMsg = ""
 
             'ロット・機種非表示
-            If AppGlobals.gunyLOT_YOUHI <> FkDefinitions.genmLotYouhi.Need Then
-                With m_SpdInfo.Fld(fldId.LOT_NO)
+            If FK01.gunyLOT_YOUHI <> FKDef.genmLotYouhi.Need Then
+                With m_SpdInfo.Fld(FieldId.LOT_NO)
                     .IsYuko = False
                     .IsDisp = False
                     .IsSkip = True
                     Me.spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""
                 End With
 
-                With m_SpdInfo.Fld(fldId.KISYU)
+                With m_SpdInfo.Fld(FieldId.LOT_RENBAN)
                     .IsYuko = False
                     .IsDisp = False
                     .IsSkip = True
@@ -470,20 +470,20 @@ Partial Public Class StockEntryForm
             PO_ErrMsg = ""
 
             '規格タイトル（スプレッド）
-            With m_SpdInfo.Fld(fldId.KIKAKU)
-                Me.spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = AppGlobals.gstrKIKAKU_TITLE
+            With m_SpdInfo.Fld(FieldId.KIKAKU)
+                Me.spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = FK01.gstrKIKAKU_TITLE
             End With
 
 
             '摘要コード(アクティブでないなら見えないようにする)
             '摘要名称、摘要名称外１（主に見た目上の問題）
-            Me.lblTekiyou_Title.Visible = AppGlobals.gkinoNYUSYUKO_USE_TEKIYOU
-            Me.txtTekiCd.Enabled = AppGlobals.gkinoNYUSYUKO_USE_TEKIYOU
-            Me.txtTekiCd.Visible = AppGlobals.gkinoNYUSYUKO_USE_TEKIYOU
-            Me.txtTekiNm1.Enabled = AppGlobals.gkinoNYUSYUKO_USE_TEKIYOU
-            Me.txtTekiNm1.Visible = AppGlobals.gkinoNYUSYUKO_USE_TEKIYOU
-            Me.txtTekiNm2.Enabled = AppGlobals.gkinoNYUSYUKO_USE_TEKIYOU
-            Me.txtTekiNm2.Visible = AppGlobals.gkinoNYUSYUKO_USE_TEKIYOU
+            Me.lblTekiyou_Title.Visible = FK01.gkinoNYUSYUKO_USE_TEKIYOU
+            Me.txtTekiCd.Enabled = FK01.gkinoNYUSYUKO_USE_TEKIYOU
+            Me.txtTekiCd.Visible = FK01.gkinoNYUSYUKO_USE_TEKIYOU
+            Me.txtTekiNm1.Enabled = FK01.gkinoNYUSYUKO_USE_TEKIYOU
+            Me.txtTekiNm1.Visible = FK01.gkinoNYUSYUKO_USE_TEKIYOU
+            Me.txtTekiNm2.Enabled = FK01.gkinoNYUSYUKO_USE_TEKIYOU
+            Me.txtTekiNm2.Visible = FK01.gkinoNYUSYUKO_USE_TEKIYOU
 
 
             DispSetting_By_DenpyoKinou = 0
@@ -531,10 +531,10 @@ Partial Public Class StockEntryForm
             strSQL = strSQL & " A.DEN_BNR_CD = '7' AND"
             strSQL = strSQL & " A.CHECK_FL = 1 AND"
             strSQL = strSQL & " A.SIYO_KBN = 1 AND"
-            strSQL = strSQL & " A.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' "
+            strSQL = strSQL & " A.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
             rcdSet = New DataSet
             '実行
-            ret = AppGlobals.gcnnMain.ExecuteAdapter(strSQL, rcdSet, "")
+            ret = FK01.gcnnMain.ExecuteAdapter(strSQL, rcdSet, "")
             If ret <> 0 Then
                 If ret = Com01Def.Com01Err.Inv Then
                     SkipSetting_By_C11_KOUMOKU = 0
@@ -563,55 +563,55 @@ Partial Public Class StockEntryForm
 
                     Case "DENKU_CD"
                         '表示項目の内、このフィールドにあたる物は全てスキップ対象とする。
-                        m_SpdInfo.Fld(fldId.DENKU_CD).IsSkip = True
+                        m_SpdInfo.Fld(FieldId.DENKU_RM).IsSkip = True
                     Case "HIN_NM1"
                         '表示項目の内、このフィールドにあたる物は全てスキップ対象とする。
-                        m_SpdInfo.Fld(fldId.HIN_NM1).IsSkip = True
+                        m_SpdInfo.Fld(FieldId.HIN_NM1).IsSkip = True
                     Case "KIKAKU"
                         '表示項目の内、このフィールドにあたる物は全てスキップ対象とする。
-                        m_SpdInfo.Fld(fldId.KIKAKU).IsSkip = True
+                        m_SpdInfo.Fld(FieldId.KIKAKU).IsSkip = True
 
                     Case "SUNPOU_1"
                         '表示項目の内、このフィールドにあたる物は全てスキップ対象とする。
-                        m_SpdInfo.Fld(fldId.SUNPOU_1).IsSkip = True
+                        m_SpdInfo.Fld(FieldId.SUNPOU_1).IsSkip = True
                     Case "SUNPOU_2"
                         '表示項目の内、このフィールドにあたる物は全てスキップ対象とする。
-                        m_SpdInfo.Fld(fldId.SUNPOU_2).IsSkip = True
+                        m_SpdInfo.Fld(FieldId.SUNPOU_2).IsSkip = True
                     Case "SUNPOU_3"
                         '表示項目の内、このフィールドにあたる物は全てスキップ対象とする。
-                        m_SpdInfo.Fld(fldId.SUNPOU_3).IsSkip = True
+                        m_SpdInfo.Fld(FieldId.SUNPOU_3).IsSkip = True
                     Case "SUNPOU_4"
                         '表示項目の内、このフィールドにあたる物は全てスキップ対象とする。
-                        m_SpdInfo.Fld(fldId.SUNPOU_4).IsSkip = True
+                        m_SpdInfo.Fld(FieldId.SUNPOU_4).IsSkip = True
 
                     Case "SOUKO_CD"
-                        m_SpdInfo.Fld(fldId.SOUKO_CD).IsSkip = True
+                        m_SpdInfo.Fld(FieldId.SOUKO_CD).IsSkip = True
                     Case "LOT_NO"
-                        m_SpdInfo.Fld(fldId.LOT_NO).IsSkip = True
+                        m_SpdInfo.Fld(FieldId.LOT_NO).IsSkip = True
                     Case "INSU"
-                        m_SpdInfo.Fld(fldId.INSU).IsSkip = True
+                        m_SpdInfo.Fld(FieldId.INSU).IsSkip = True
                     Case "SUR_TANI_NM"
-                        m_SpdInfo.Fld(fldId.SUR_TANI_NM).IsSkip = True
+                        m_SpdInfo.Fld(FieldId.SUR_TANI_NM).IsSkip = True
                     Case "JUR"
-                        m_SpdInfo.Fld(fldId.JUR).IsSkip = True
+                        m_SpdInfo.Fld(FieldId.JUR).IsSkip = True
                     Case "NAGASA"
-                        m_SpdInfo.Fld(fldId.NAGASA).IsSkip = True
+                        m_SpdInfo.Fld(FieldId.NAGASA).IsSkip = True
                     Case "G_TANKA_KBN"
-                        m_SpdInfo.Fld(fldId.G_TANKA_KBN).IsSkip = True
+                        m_SpdInfo.Fld(FieldId.G_TANKA_KBN).IsSkip = True
                     Case "TANKA"
-                        m_SpdInfo.Fld(fldId.TANKA).IsSkip = True
+                        m_SpdInfo.Fld(FieldId.TANKA).IsSkip = True
                     Case "KIN"
-                        m_SpdInfo.Fld(fldId.KIN).IsSkip = True
+                        m_SpdInfo.Fld(FieldId.KIN).IsSkip = True
                     Case "BIKOU"
-                        m_SpdInfo.Fld(fldId.BIKOU).IsSkip = True
+                        m_SpdInfo.Fld(FieldId.BIKOU).IsSkip = True
                     Case "MILL_NO"
-                        m_SpdInfo.Fld(fldId.MILL_NO).IsSkip = True
+                        m_SpdInfo.Fld(FieldId.MILL_NO).IsSkip = True
                     Case "CHECK_MK"
-                        m_SpdInfo.Fld(fldId.CHECK_MK).IsSkip = True
+                        m_SpdInfo.Fld(FieldId.CHECK_MK).IsSkip = True
                     Case "HIN_SYU_CD"
-                        m_SpdInfo.Fld(fldId.HIN_SYU_CD).IsSkip = True
+                        m_SpdInfo.Fld(FieldId.HIN_SYU_RM).IsSkip = True
                     Case "TANI_JUR"
-                        m_SpdInfo.Fld(fldId.TANI_JUR).IsSkip = True
+                        m_SpdInfo.Fld(FieldId.TANI_JUR).IsSkip = True
 
                 End Select
 

@@ -1,5 +1,5 @@
 Partial Public Class StockEntryForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
     'ここは共通
 
@@ -148,7 +148,7 @@ Partial Public Class StockEntryForm
     '----------------------------------------------------------------------------------------
     '倉庫構造体のセット
     '----------------------------------------------------------------------------------------
-    Private Sub SetSoukoStruct(ByRef PI_FK02_Souko As ItemMasterRecords.gtypSouko_Rec, ByRef PO_Souko As typSouko)
+    Private Sub SetSoukoStruct(ByRef PI_FK02_Souko As FK02.gtypSouko_Rec, ByRef PO_Souko As typSouko)
 
         ' Only code, name and business code are copied. Other members of PO_Souko keep their
         ' values.
@@ -433,13 +433,13 @@ Partial Public Class StockEntryForm
                     End With
 
                     '機能キー
-                    SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F5, SyoriBtnState.OutOfUse)
-                    SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F6, SyoriBtnState.OutOfUse)
-                    SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F7, SyoriBtnState.OutOfUse)
-                    SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F8, SyoriBtnState.OutOfUse)
-                    SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F9, SyoriBtnState.OutOfUse)
-                    SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F10, SyoriBtnState.OutOfUse)
-                    SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F11, SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F5, SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F6, SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F7, SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F8, SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F9, SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F10, SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F11, SyoriBtnState.OutOfUse)
 
                 Case MyMode.Add_1
                     'キー部
@@ -450,7 +450,7 @@ Partial Public Class StockEntryForm
                     SetChildCtrlEnabled(pnlKey, True)
                     ' With manual numbering the user types the slip number. Otherwise the field
                     ' holds a provisional number and is read-only.
-                    If m_Saiban.SAIBANHOU = SharedDefinitions.genmSaibanHou.Nyuryoku Then
+                    If m_Saiban.SAIBANHOU = FKDef.genmSaibanHou.Nyuryoku Then
                         lblDenNo_Title.Text = "伝票No"
                         txtDenNo.ReadOnly = False
                     Else
@@ -474,14 +474,14 @@ Partial Public Class StockEntryForm
                     End With
 
                     '機能キー
-                    SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F5, SyoriBtnState.OutOfUse)
-                    SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F6, SyoriBtnState.OutOfUse)
-                    SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F7, SyoriBtnState.InUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F5, SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F6, SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F7, SyoriBtnState.InUse)
                     ' Multiplying a Boolean by -1 turns True into 1 and False into 0.
-                    SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F8, (m_Kengen.Edit Or m_Kengen.Syokai) * -1)
-                    SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F9, (m_Kengen.Delete) * -1)
-                    SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F10, SyoriBtnState.OutOfUse)
-                    SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F11, SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F8, (m_Kengen.Edit Or m_Kengen.Syokai) * -1)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F9, (m_Kengen.Delete) * -1)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F10, SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F11, SyoriBtnState.OutOfUse)
 
                 ' In the first step of edit or delete only the slip number is entered. Slip type
                 ' and warehouses are locked.
@@ -509,23 +509,23 @@ Partial Public Class StockEntryForm
                     End With
 
                     '機能キー
-                    SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F5, SyoriBtnState.OutOfUse)
-                    SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F6, SyoriBtnState.OutOfUse)
-                    SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F7, (m_Kengen.Add) * -1)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F5, SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F6, SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F7, (m_Kengen.Add) * -1)
                     '< ヘルプ >-----------------------------------------------------------------
                     '    編集ボタンは伝票修正で使用可、伝票削除は使用不能
                     '    削除ボタンは伝票修正で使用不能、伝票削除は使用可
                     '-----------------------------------------------------------------------------
                     If PI_Mode = MyMode.Edit_1 Then
-                        SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F8, SyoriBtnState.InUse)
-                        SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F9, (m_Kengen.Delete) * -1)
+                        SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F8, SyoriBtnState.InUse)
+                        SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F9, (m_Kengen.Delete) * -1)
                     Else
-                        SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F8, (m_Kengen.Edit Or m_Kengen.Syokai) * -1)
-                        SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F9, SyoriBtnState.InUse)
+                        SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F8, (m_Kengen.Edit Or m_Kengen.Syokai) * -1)
+                        SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F9, SyoriBtnState.InUse)
                     End If
 
-                    SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F10, SyoriBtnState.OutOfUse)
-                    SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F11, SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F10, SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F11, SyoriBtnState.OutOfUse)
 
                 Case MyMode.Add_2, MyMode.Edit_2, MyMode.Delete_2
                     With grpKey
@@ -535,7 +535,7 @@ Partial Public Class StockEntryForm
                     ' This disables every input in the key panel, including txtDenNo. That is why
                     ' txtDenNo is re-enabled after this call and not before it.
                     SetChildCtrlEnabled(pnlKey, False)
-                    If PI_Mode = MyMode.Add_2 And m_Saiban.SAIBANHOU = SharedDefinitions.genmSaibanHou.Nyuryoku Then
+                    If PI_Mode = MyMode.Add_2 And m_Saiban.SAIBANHOU = FKDef.genmSaibanHou.Nyuryoku Then
                         With Me.txtDenNo
                             .Enabled = True
                             .ReadOnly = False
@@ -559,29 +559,29 @@ Partial Public Class StockEntryForm
                     '機能キー
                     '権限としては＿Add_2-Edit_2-Delete_2-共通  Edit_2を新規モードだけど権限なしでもRDBを見れるようにする為
                     If PI_Mode = MyMode.Edit_2 Then
-                        SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F5, SyoriBtnState.OutOfUse)
+                        SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F5, SyoriBtnState.OutOfUse)
                     Else
-                        SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F5, (m_GamenKyoka.DbKousin) * -1)
+                        SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F5, (m_GamenKyoka.DbKousin) * -1)
                     End If
-                    SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F6, SyoriBtnState.CanUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F6, SyoriBtnState.CanUse)
                     ' CInt of a Boolean gives -1 for True and 0 for False, unlike the *-1 form
                     ' above, which gives 1.
-                    SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F7, CInt(PI_Mode = MyMode.Add_2))
-                    SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F8, CInt(PI_Mode = MyMode.Edit_2))
-                    SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F9, CInt(PI_Mode = MyMode.Delete_2))
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F7, CInt(PI_Mode = MyMode.Add_2))
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F8, CInt(PI_Mode = MyMode.Edit_2))
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F9, CInt(PI_Mode = MyMode.Delete_2))
 
                     If PI_Mode = MyMode.Edit_2 Then
                         ' In Edit_2, F10 needs Add permission, and slip type index 5 excludes it.
                         If m_Kengen.Add And cboSyoriKbn.SelectedIndex <> 5 Then
-                            SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F10, SyoriBtnState.CanUse)
+                            SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F10, SyoriBtnState.CanUse)
                         Else
-                            SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F10, SyoriBtnState.OutOfUse)
+                            SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F10, SyoriBtnState.OutOfUse)
                         End If
                     Else
-                        SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F10, SyoriBtnState.OutOfUse)
+                        SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F10, SyoriBtnState.OutOfUse)
                     End If
 
-                    SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F11, SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F11, SyoriBtnState.OutOfUse)
 
                 ' An unknown mode only queues a message. The label code below still runs, and
                 ' m_Mode still takes PI_Mode.
@@ -594,15 +594,15 @@ Partial Public Class StockEntryForm
                 Select Case PI_Mode
                     Case MyMode.Add_1, MyMode.Add_2
                         .Text = "新規伝票"
-                        .BackColor = AppCore.gcolorModeNew
+                        .BackColor = FK01.gcolorModeNew
 
                     Case MyMode.Edit_1, MyMode.Edit_2
                         .Text = "伝票修正"
-                        .BackColor = AppCore.gcolorModeEdt
+                        .BackColor = FK01.gcolorModeEdt
 
                     Case MyMode.Delete_1, MyMode.Delete_2
                         .Text = "伝票削除"
-                        .BackColor = AppCore.gcolorModeDel
+                        .BackColor = FK01.gcolorModeDel
 
                     Case Else
                         .Text = ""

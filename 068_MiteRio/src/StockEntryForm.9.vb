@@ -2,7 +2,7 @@ Imports FarPoint.Win.Spread
 Imports GrapeCity.Win.Editors
 
 Partial Public Class StockEntryForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
     '---------------------------------------------------------------------------
     ' メンバー変数
@@ -136,7 +136,7 @@ Partial Public Class StockEntryForm
            m_Kengen.Edit Then
             ' This turns F5 on only in Edit_2 mode with DB update permitted and edit rights, and
             ' only while F5 is still disabled. Nothing here turns it off.
-            Call Me.SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F5, BaseEntryForm.SyoriBtnState.CanUse)
+            Call Me.SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F5, FRM_COM01_001.SyoriBtnState.CanUse)
         End If
 
     End Sub
@@ -276,8 +276,8 @@ Partial Public Class StockEntryForm
                     With txtEditorStr_Cd
                         .MaxLength = 20                         'MAX文字数設定
                         .AllowSpace = AllowSpace.None
-                        .Format = AppCore.gusrEditerCharSet_MstCd.Format
-                        .ImeMode = AppCore.gusrEditerCharSet_MstCd.ImeMode                '文字種の制限
+                        .Format = FK01.gusrEditerCharSet_MstCd.Format
+                        .ImeMode = FK01.gusrEditerCharSet_MstCd.ImeMode                '文字種の制限
                         .ContentAlignment = ContentAlignment.MiddleLeft '文字の配置設定
 
                         ' The code box is shown for field 4 even when the cell is locked, but it
@@ -333,9 +333,9 @@ Partial Public Class StockEntryForm
                         m_curEditor = txtEditorStr_Nm
                     End If
                 Case 12
-                    Dim sLotFl As SharedDefinitions.genmLotFl
+                    Dim sLotFl As FKDef.genmLotFl
                     ' The lot flag is read from field 48 of the same record.
-                    sLotFl = CType(SpdComm.GetCellValue_Integer(spd1_Main, sMaxDan + m_SpdInfo.Fld(48).Dan, m_SpdInfo.Fld(48).Retu), SharedDefinitions.genmLotFl)
+                    sLotFl = CType(SpdComm.GetCellValue_Integer(spd1_Main, sMaxDan + m_SpdInfo.Fld(48).Dan, m_SpdInfo.Fld(48).Retu), FKDef.genmLotFl)
                     ' The lot editor is used only when field 12 is valid and displayed in this
                     ' layout. It takes at most 4 characters with IME off.
                     If CellLock = True AndAlso m_SpdInfo.Fld(12).IsYuko AndAlso m_SpdInfo.Fld(12).IsDisp Then
@@ -345,7 +345,7 @@ Partial Public Class StockEntryForm
                             .AllowSpace = AllowSpace.None
                             .Format = ""
                             .ImeMode = ImeMode.Disable
-                            If sLotFl = SharedDefinitions.genmLotFl.LOT AndAlso Not CellLock Then
+                            If sLotFl = FKDef.genmLotFl.LOT AndAlso Not CellLock Then
                                 .SideButtons(0).Visible = ButtonVisibility.NotShown  '入力支援ボタン非表示
                             Else
                                 .SideButtons(0).Visible = ButtonVisibility.ShowAlways
@@ -361,7 +361,7 @@ Partial Public Class StockEntryForm
                             .MaxLength = 12   'MAX文字数設定
                             .ContentAlignment = ContentAlignment.MiddleLeft '文字の配置設定
                             .AllowSpace = AllowSpace.None
-                            .Format = AppCore.gusrEditerCharSet_MstCd.Format
+                            .Format = FK01.gusrEditerCharSet_MstCd.Format
                             .ImeMode = ImeMode.Disable                '文字種の制限
                             .SideButtons(0).Visible = ButtonVisibility.ShowAlways
                             .ReadOnly = False
@@ -383,11 +383,11 @@ Partial Public Class StockEntryForm
                     If CellLock = True Then
                         With txtEditorNum
                             ' Quantity-type fields allow 7 integer digits, up to ±9,999,999. The
-                            ' decimal places come from the shared AppCore settings.
+                            ' decimal places come from the shared FK01 settings.
                             .orgMinValue = -9999999D
                             .orgMaxValue = 9999999D
-                            .SetInputFields(7, AppCore.gKetaSUR_SYOSU_DISP, "")
-                            .SetDisplayFields(AppCore.gKetaSUR_SYOSU_DISP, ",")
+                            .SetInputFields(7, FK01.gKetaSUR_SYOSU_DISP, "")
+                            .SetDisplayFields(FK01.gKetaSUR_SYOSU_DISP, ",")
                             .SideButtons(0).Visible = ButtonVisibility.NotShown  '入力支援ボタン非表示
                             .ReadOnly = False
 
@@ -400,8 +400,8 @@ Partial Public Class StockEntryForm
                         With txtEditorNum
                             .orgMinValue = -9999999D
                             .orgMaxValue = 9999999D
-                            .SetInputFields(7, AppCore.gKetaJUR_SYOSU_DISP, "")
-                            .SetDisplayFields(AppCore.gKetaJUR_SYOSU_DISP, ",")
+                            .SetInputFields(7, FK01.gKetaJUR_SYOSU_DISP, "")
+                            .SetDisplayFields(FK01.gKetaJUR_SYOSU_DISP, ",")
                             .SideButtons(0).Visible = ButtonVisibility.NotShown  '入力支援ボタン非表示
                             .ReadOnly = False
 
@@ -414,8 +414,8 @@ Partial Public Class StockEntryForm
                         With txtEditorNum
                             .orgMinValue = -9999999D
                             .orgMaxValue = 9999999D
-                            .SetInputFields(7, AppCore.gKetaNAGASA_SYOSU_DISP, "")
-                            .SetDisplayFields(AppCore.gKetaNAGASA_SYOSU_DISP, ",")
+                            .SetInputFields(7, FK01.gKetaNAGASA_SYOSU_DISP, "")
+                            .SetDisplayFields(FK01.gKetaNAGASA_SYOSU_DISP, ",")
                             .SideButtons(0).Visible = ButtonVisibility.NotShown  '入力支援ボタン非表示
                             .ReadOnly = False
 
@@ -445,8 +445,8 @@ Partial Public Class StockEntryForm
                             ' The unit price allows 9 integer digits, up to ±999,999,999.
                             .orgMinValue = -999999999D
                             .orgMaxValue = 999999999D
-                            .SetInputFields(9, AppCore.gKetaTANKA_SYOSU_DISP, "")
-                            .SetDisplayFields(AppCore.gKetaTANKA_SYOSU_DISP, ",")
+                            .SetInputFields(9, FK01.gKetaTANKA_SYOSU_DISP, "")
+                            .SetDisplayFields(FK01.gKetaTANKA_SYOSU_DISP, ",")
                             .SideButtons(0).Visible = ButtonVisibility.NotShown  '入力支援ボタン非表示
                             .ReadOnly = False
 
@@ -501,7 +501,7 @@ Partial Public Class StockEntryForm
                             .MaxLength = 9                                  'MAX文字数設定
                             .ContentAlignment = ContentAlignment.MiddleRight '文字の配置設定
                             .AllowSpace = AllowSpace.None
-                            .Format = AppCore.gusrEditerCharSet_DenNo.Format
+                            .Format = FK01.gusrEditerCharSet_DenNo.Format
                             .ImeMode = ImeMode.Disable                '文字種の制限
                             .SideButtons(0).Visible = ButtonVisibility.ShowAlways              '入力支援ボタン表示
                             ' The field is read-only while its side button stays enabled, so the
@@ -617,7 +617,7 @@ Partial Public Class StockEntryForm
             ' The slip code of the record selects the 伝区 master row, whose sign settings decide
             ' the sign rule below.
             sStok = SpdComm.GetCellValue_String(spd1_Main, sFldDan + m_SpdInfo.Fld(31).Dan, m_SpdInfo.Fld(31).Retu)
-            sDenkuIdx = DenkuLookup.FK07_GetDenkuIdx(m_Denku, sStok)
+            sDenkuIdx = FK07.FK07_GetDenkuIdx(m_Denku, sStok)
 
             Select Case TypeName(m_curEditor)
                 Case "Ctl_GcColorText"
@@ -715,7 +715,7 @@ Partial Public Class StockEntryForm
                                                   sFldDan + m_SpdInfo.Fld(32).Dan, m_SpdInfo.Fld(32).Retu)
                             ' The combo index is taken to equal the 品種 master index, so the combo
                             ' items must be in the same order as m_Hinsyu.
-                            sIdx = DenkuLookup.FK07_GetHinsyuIdx(m_Hinsyu, sHinsyu)
+                            sIdx = FK07.FK07_GetHinsyuIdx(m_Hinsyu, sHinsyu)
                             DirectCast(m_curEditor, Ctl_GcColorCombo).SelectedIndex = sIdx
                             DirectCast(m_curEditor, Ctl_GcColorCombo).Modified = False
 

@@ -12,7 +12,7 @@ Imports GrapeCity.Spreadsheet
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class StockEntryForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
     'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
     <System.Diagnostics.DebuggerNonUserCode()> _
@@ -118,35 +118,35 @@ Partial Public Class StockEntryForm
     Private _orderDisplayPermissionKind As Integer                          ' 受注明細可能区分
 
     '基本変数定義
-    Private _nskData As InOutService                                        ' クラス_入出庫
+    Private _nskData As CLS_D41_Nsk                                        ' クラス_入出庫
     ''' <summary>
     ''' The header is kept twice, as it was read and as it is being edited. Updating one does not
     ''' change the other.
     ''' </summary>
-    Private m_NskOld As InOutService.StockHeaderRecord                      ' Structure_入出庫_旧
-    Private m_NskNew As InOutService.StockHeaderRecord                      ' Structure_入出庫_新
+    Private m_NskOld As CLS_D41_Nsk.gtypNskHd                      ' Structure_入出庫_旧
+    Private m_NskNew As CLS_D41_Nsk.gtypNskHd                      ' Structure_入出庫_新
     Private m_Saiban As typSaiban                                           ' Structure_採番    
     Private m_NyuSouko As typSouko                                          ' Structure_倉庫(入庫)
     Private m_SyuSouko As typSouko                                          ' Structure_倉庫(出庫)
-    Private m_Tanto As ItemMasterRecords.gtypTanto_Rec                      ' Structure_担当者
+    Private m_Tanto As FK02.gtypTanto_Rec                      ' Structure_担当者
 
     ' マスタデータ
-    Private m_DenkuNskAll() As DenkuLookup.gtypFK07Denku                    ' 入出庫区分配列(メニュー用)
-    Private m_Denku() As DenkuLookup.gtypFK07Denku                          ' 伝票区分配列
+    Private m_DenkuNskAll() As FK07.gtypFK07Denku                    ' 入出庫区分配列(メニュー用)
+    Private m_Denku() As FK07.gtypFK07Denku                          ' 伝票区分配列
     ''' <summary>
     ''' This keeps the slip-type index shown on first display, so the screen can return to it.
     ''' m_nInitSyoriKbnIdx does the same for the processing type.
     ''' </summary>
     Private m_nInitDenkuIdx As Integer                                      ' 初期表示した区分ID
 
-    Private m_Hinsyu() As DenkuLookup.gtypFK07Hinsyu                        ' 品種配列
-    Private m_Tani() As DenkuLookup.gtypFK07Tani                            ' 単位配列
+    Private m_Hinsyu() As FK07.gtypFK07Hinsyu                        ' 品種配列
+    Private m_Tani() As FK07.gtypFK07Tani                            ' 単位配列
 
     ' マスタデータ(検索画面からの入力)
-    Private m_MeisaiInput_Hin As ItemMasterRecords.gtypHin_Rec              ' 品名マスター
-    Private m_MeisaiInput_JLineNo As OrderLookup.OrderInfo                  ' 明細用
-    Private m_MeisaiInput_LotNo As LotSelection.SelectedLot                 ' ロット用
-    Private m_MeisaiInput_Souko As StockCalc.typZaikoCalcInfo               ' 倉庫用
+    Private m_MeisaiInput_Hin As FK02.gtypHin_Rec              ' 品名マスター
+    Private m_MeisaiInput_JLineNo As OrderLookup.OrderRecord                  ' 明細用
+    Private m_MeisaiInput_LotNo As FK13Lot.gtypFK13SelLot                 ' ロット用
+    Private m_MeisaiInput_Souko As FK13_ZAIKO.typZaikoCalcInfo               ' 倉庫用
 
     '' その他変数定義
     Private m_PreVal As typPreVal                                           ' 変更前項目

@@ -423,7 +423,7 @@ Partial Public Class FRM_D51_001
         ' steps after it.
         Try
             ''ｵｱｰの参照を終了する
-            FK03Nsk.EndSansyo()
+            SlipLookup.EndSansyo()
             FK01.FK01_WriteOpeLog("終了", "")
             ''ウィンドウの状態（通常/最小化/最大化）をiniに記録する
             Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))

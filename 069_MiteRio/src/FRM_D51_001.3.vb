@@ -66,7 +66,7 @@ Partial Public Class FRM_D51_001
         Select Case e.KeyCode
             Case Keys.Enter
                 e.Handled = True
-                SetFocusToNextControl(Me, sender, Not e.Shift, DirectCast(sender, Control).TabStop)
+                SetFocusToNextControl(Me, sender, Not e.Shift, DirectCast(sender, Control).TabStop, True)
                 Exit Sub
             Case Keys.F4, Keys.Space
                 ' On a read-only box, F4 and Space are left unhandled and fall through.
@@ -138,7 +138,7 @@ Partial Public Class FRM_D51_001
         Select Case e.KeyCode
             Case Keys.Enter
                 e.Handled = True
-                SetFocusToNextControl(Me, sender, Not e.Shift, DirectCast(sender, Control).TabStop)
+                SetFocusToNextControl(Me, sender, Not e.Shift, DirectCast(sender, Control).TabStop, True)
                 Exit Sub
             Case Keys.F4, Keys.Space
                 If Not txtTekiCd.ReadOnly Then

@@ -252,21 +252,21 @@ Partial Public Class FRM_D51_001
                             ' Each (Retu, Dan) pair is used once: codes sit on Dan 1 under names
                             ' on Dan 0, and CHUUKI on Dan 1 spans the columns 9 and 10 that
                             ' HINMEI1 and HINMEI2 take on Dan 0.
-                            Case fldId.JIGYOUBU_DUMMY
+                            Case fldId.HIN_CD
                                 .Retu = 0                       '列位置（表示上）
                                 .Dan = 0                        '段位置（表示上）
                                 .CellStyleNm = C_STYLENAME_TEXT   'シートの初期表示時のセル書式
                                 .ValueAsNewRow = ""             '新規入力時のセルの初期表示値
                                 .IsSkip = True
 
-                            Case fldId.KMK_CODE_DUMMY
+                            Case fldId.HIN_NM1
                                 .Retu = 0                       '列位置（表示上）
                                 .Dan = 1                        '段位置（表示上）
                                 .CellStyleNm = C_STYLENAME_TEXT   'シートの初期表示時のセル書式
                                 .ValueAsNewRow = ""             '新規入力時のセルの初期表示値
                                 .IsSkip = True
 
-                            Case fldId.KMK_NAME_DUMMY
+                            Case fldId.KIKAKU
                                 .Retu = 1                       '列位置（表示上）
                                 .Dan = 0                        '段位置（表示上）
                                 .ColSpan = 2                    '列幅
@@ -274,7 +274,7 @@ Partial Public Class FRM_D51_001
                                 .ValueAsNewRow = ""             '新規入力時のセルの初期表示値
                                 .IsSkip = True
 
-                            Case fldId.KMK_CODE
+                            Case fldId.SUNPOU_1
                                 .Retu = 1                       '列位置（表示上）
                                 .Dan = 1                        '段位置（表示上）
                                 ' These code fields use the dimension style, so they show 2
@@ -283,98 +283,98 @@ Partial Public Class FRM_D51_001
                                 .ValueAsNewRow = 0D
                                 .IsSkip = True
 
-                            Case fldId.BMN_CODE
+                            Case fldId.SUNPOU_2
                                 .Retu = 2                       '列位置（表示上）
                                 .Dan = 1                        '段位置（表示上）
                                 .CellStyleNm = C_STYLENAME_SUNPOU '数値（整数2-4,8桁） ' ＧＣ 修正
                                 .ValueAsNewRow = 0D
                                 .IsSkip = True
 
-                            Case fldId.KOU_CODE
+                            Case fldId.SUNPOU_3
                                 .Retu = 3                       '列位置（表示上）
                                 .Dan = 1                        '段位置（表示上）
                                 .CellStyleNm = C_STYLENAME_SUNPOU '数値（整数2-4,8桁） ' ＧＣ 修正
                                 .ValueAsNewRow = 0D
                                 .IsSkip = True
 
-                            Case fldId.SYU_CODE
+                            Case fldId.SUNPOU_4
                                 .Retu = 4                       '列位置（表示上）
                                 .Dan = 1                        '段位置（表示上）
                                 .CellStyleNm = C_STYLENAME_SUNPOU '数値（整数2-4,8桁） ' ＧＣ 修正
                                 .ValueAsNewRow = 0D
                                 .IsSkip = True
 
-                            Case fldId.TAN_CODE
+                            Case fldId.LOT_NO
                                 .Retu = 5                       '列位置（表示上）
                                 .Dan = 0                        '段位置（表示上）
                                 .CellStyleNm = C_STYLENAME_TEXT   '文字列
                                 .ValueAsNewRow = 0D
                                 .IsSkip = True
 
-                            Case fldId.TEKIYOU
+                            Case fldId.LOT_RENBAN
                                 .Retu = 5                       '列位置（表示上）
                                 .Dan = 1                        '段位置（表示上）
                                 .CellStyleNm = C_STYLENAME_INTEGER   '摘要
                                 .ValueAsNewRow = 0D
                                 .IsSkip = True
 
-                            Case fldId.TANIJUR
+                            Case fldId.TANI_JUR
                                 .Retu = 6                       '列位置（表示上）
                                 .Dan = 1                        '段位置（表示上）
                                 .CellStyleNm = C_STYLENAME_TANIJUR   '単位重量
                                 .ValueAsNewRow = 0D
                                 .IsSkip = True
 
-                            Case fldId.SUR
+                            Case fldId.TYOUBO_SUR
                                 .Retu = 7                       '列位置（表示上）
                                 .Dan = 0                        '段位置（表示上）
                                 .CellStyleNm = C_STYLENAME_SUR    '数量
                                 .ValueAsNewRow = 0D
                                 .IsSkip = True
 
-                            Case fldId.JUR
+                            Case fldId.TYOUBO_JUR
                                 .Retu = 8                       '列位置（表示上）
                                 .Dan = 0                        '段位置（表示上）
                                 .CellStyleNm = C_STYLENAME_JUR    '重量
                                 .ValueAsNewRow = 0D
                                 .IsSkip = True
 
-                            Case fldId.SUR_VALUE
+                            Case fldId.TANA_SUR
                                 .Retu = 7                       '列位置（表示上）
                                 .Dan = 1                        '段位置（表示上）
                                 .CellStyleNm = C_STYLENAME_SUR    '数量値
                                 .ValueAsNewRow = 0D
                                 .CanEditAsNewRow = True
 
-                            Case fldId.JUR_VALUE
+                            Case fldId.TANA_JUR
                                 .Retu = 8                       '列位置（表示上）
                                 .Dan = 1                        '段位置（表示上）
                                 .CellStyleNm = C_STYLENAME_JUR    '重量値
                                 .ValueAsNewRow = 0D
                                 .CanEditAsNewRow = True
 
-                            Case fldId.HINMEI1
+                            Case fldId.GAP_SUR
                                 .Retu = 9                        '列位置（表示上）
                                 .Dan = 0                         '段位置（表示上）
                                 .CellStyleNm = C_STYLENAME_SUR   '品名１
                                 .ValueAsNewRow = 0D
                                 .IsSkip = True
 
-                            Case fldId.HINMEI2
+                            Case fldId.GAP_JUR
                                 .Retu = 10                       '列位置（表示上）
                                 .Dan = 0                        '段位置（表示上）
                                 .CellStyleNm = C_STYLENAME_JUR    '品名２
                                 .ValueAsNewRow = 0D
                                 .IsSkip = True
 
-                            Case fldId.SIN_NAME
+                            Case fldId.TANA_HOU_NM
                                 .Retu = 4                       '列位置（表示上）
                                 .Dan = 0                        '段位置（表示上）
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
                                 .IsSkip = True
 
-                            Case fldId.CHUUKI
+                            Case fldId.BIKOU
                                 .Retu = 9                        '列位置（表示上）
                                 .Dan = 1                         '段位置（表示上）
                                 .ColSpan = 2                     '列幅
@@ -431,7 +431,7 @@ Partial Public Class FRM_D51_001
                         .CanEditAsNewRow = False   '新規行の編集（使用しない）
 
                         Select Case CType(intI, FRM_D51_001.fldId)
-                            Case fldId.ID1
+                            Case fldId.DUMMY
                                 .CellStyleNm = Text             'シートの初期表示時のセル書式
                                 .ValueAsNewRow = ""             '新規入力時のセルの初期表示値
 
@@ -522,7 +522,7 @@ Partial Public Class FRM_D51_001
             PO_ErrMsg = ""
 
             '------ 摘要の設定による使用設定の実施 ------
-            With m_SpdInfo.Fld(fldId.KMK_CODE_DUMMY)
+            With m_SpdInfo.Fld(fldId.KIKAKU)
                 ' The column header cell is addressed with the field's own Dan and Retu, so the
                 ' header needs at least two rows, and this must run after SetSpdInfo and after the
                 ' column count is set.
@@ -625,7 +625,7 @@ Partial Public Class FRM_D51_001
                         Case "BIKOU"
                             ' This overrides the IsSkip False that SetSpdInfo gives CHUUKI, so it
                             ' must run after SetSpdInfo or it is undone.
-                            m_SpdInfo.Fld(fldId.CHUUKI).IsSkip = True
+                            m_SpdInfo.Fld(fldId.BIKOU).IsSkip = True
 
                     End Select
 

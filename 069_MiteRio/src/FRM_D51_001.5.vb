@@ -12,6 +12,10 @@ Partial Public Class FRM_D51_001
     '========================================================================================
     '《スプレッドの情報(項目配置や型等)》
     '《カレントセル情報（列番号や行番号）》
+    '《エディターを持つ項目のIdx（fldId：棚卸数量・棚卸重量・備考）》
+    Private Const cFldIdx_TankaSur As Integer = fldId.TANA_SUR
+    Private Const cFldIdx_TankaJur As Integer = fldId.TANA_JUR
+    Private Const cFldIdx_ShohinNm As Integer = fldId.BIKOU
 
     '《モード情報》
 

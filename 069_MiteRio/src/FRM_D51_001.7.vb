@@ -29,8 +29,8 @@ Partial Public Class FRM_D51_001
                 Exit Function
             End If
             Select Case FK02.FK02_Search_Souko(txtSoukoCd.Text, False, FK02.FK02Siyokbn.SiyoAll, "")
-                Case FK02.SearchSouko.NORMAL
-                Case FK02.SearchSouko.NO_MST
+                Case 0      '正常（FK02_Search_Souko の戻値）
+                Case 100    '該当データなし
                     PO_FocusCtl = txtSoukoCd
                     PO_ErrMsg = "入力された倉庫コードは存在しません。"
                     Exit Function
@@ -283,7 +283,7 @@ Partial Public Class FRM_D51_001
             m_Meisai.Clear()
 
             '抽出条件の設定
-            With MDL_Main.D15_m_Joken
+            With MDL_D51_Main.D15_m_Joken
 
                 .SoukoCd = Trim(txtSoukoCd.Text)             '倉庫コード(HEAD)
                 ' The lot option decides both the extraction mode and whether lot columns are read

@@ -444,7 +444,7 @@ PROC_EXIT:
                         Case FKDef.genmTanaHou.Lot
                             .SUR_TANKA_ZEIOFF = m_Meisai(i).Hin_SUR_LOT_GENTANKA
                             .JUR_TANKA_ZEIOFF = m_Meisai(i).Hin_JUR_LOT_GENTANKA
-                        Case FKDef.genmTanaHou.HGen
+                        Case FKDef.genmTanaHou.StandardCost
                             .SUR_TANKA_ZEIOFF = m_Meisai(i).Hin_SUR_HGEN_TNK_NUKI
                             .JUR_TANKA_ZEIOFF = m_Meisai(i).Hin_JUR_HGEN_TNK_NUKI
                         Case Else

@@ -98,11 +98,7 @@ Partial Public Class FRM_D51_001
     ''' </summary>
     Private m_DenkuNskAll() As FK07.gtypFK07Denku
 
-    ''' <summary>
-    ''' This list is declared without New, so it is Nothing until code creates it. Check it before
-    ''' reading or adding lines.
-    ''' </summary>
-    Private m_Meisai As List(Of typMeisai)
+    Private m_Meisai As New List(Of typMeisai)
 
     ''' <summary>
     ''' These two records hold the state for each background run, so each worker keeps its own

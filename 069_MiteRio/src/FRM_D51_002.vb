@@ -746,7 +746,7 @@ ExitTry:
                         End If
                         ' Only stock-managed products can be counted; others reject the whole
                         ' file.
-                        If gusrFK02_Hin.ZAIKO_YOUHI <> FKDef.genmZaikoYou.ZaikoYou Then
+                        If gusrFK02_Hin.ZAIKO_YOUHI <> FKDef.genmZaikoYouhi.Need Then
                             PO_ErrMsg = "指定された商品は在庫管理不要です。商品コード[ " + strItem + " ]"
                             GoTo ExitTry
                         End If
@@ -1020,7 +1020,7 @@ ExitTry:
             ' The unit price source depends on TANA_HOU. Tujyou uses the master prices, Lot uses
             ' the lot price from GetLotTnk, and any other value uses the master stock prices.
             Select Case gusrFK02_Hin.TANA_HOU   'FK02_Hinマスタ.棚卸金額の計算方法
-                Case FKDef.genmTanaHou.Tujyou '0:通常
+                Case FKDef.genmTanaHou.StandardCost '0:通常
                     PO_bd.SUR_TANKA_ZEIOFF = gusrFK02_Hin.SUR_HGEN_TNK_NUKI
                     PO_bd.JUR_TANKA_ZEIOFF = gusrFK02_Hin.JUR_HGEN_TNK_NUKI
                 Case FKDef.genmTanaHou.Lot

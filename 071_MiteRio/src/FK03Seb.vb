@@ -607,10 +607,10 @@ Public Module FK03Seb
                 '-------------------------------------------------------------------------------------------
                 ObjSB.AppendLine("WHERE ")
 
-                ' Only log rows of the ConfirmationArrival kind are searched in the history
+                ' Only log rows of the Delete kind (deleted slips) are searched in the history
                 ' branch.
                 If i <> 0 Then
-                    ObjSB.AppendLine(" H.LOG_FL = " & CInt(genmLogKbn.ConfirmationArrival) & " AND ")
+                    ObjSB.AppendLine(" H.LOG_FL = " & CInt(genmLogKbn.Delete) & " AND ")
                 End If
 
                 If m_JokenFK03Seb.SEIBI_YMD_from.Trim <> "" Then

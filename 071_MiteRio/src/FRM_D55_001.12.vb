@@ -159,6 +159,8 @@ Partial Public Class FRM_D55_001
         Empty = 0
 
         Mst_NoWait
+        MstExe
+        MstExe_NoWait
 
         KickXxx
     End Enum
@@ -198,6 +200,7 @@ Partial Public Class FRM_D55_001
         Ok = 0
         Warikomi
         Err
+        Warning
     End Enum
 
     Private Structure typBgKousinInfo

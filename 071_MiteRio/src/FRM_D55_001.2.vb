@@ -1,5 +1,5 @@
 Partial Class FRM_D55_001
-    Inherits jp.co.evrovio.lornefen.HbmCom.CommonSSK.FRM_COM01_001
+    Inherits FRM_COM01_001
 
 #Region "イベントリスト"
 

@@ -276,7 +276,7 @@ Partial Public Class FRM_D55_001
 					With FK02.gusrFK02_Tekiyou
 						txtTekiCd.Text = .TEKI_CD
 						txtTekiCd.Modified = False
-						txtTekiNm.Text = .TEKI_NM
+						txtTekiNm.Text = .TEKI_NM1
 					End With
 				End If
 				Exit Sub
@@ -295,7 +295,7 @@ Partial Public Class FRM_D55_001
 			If FK02.FK02_Search_Tekiyou(txtTekiCd.Text, False) = 0 Then
 				With FK02.gusrFK02_Tekiyou
 					txtTekiCd.Text = .TEKI_CD
-					txtTekiNm.Text = .TEKI_NM
+					txtTekiNm.Text = .TEKI_NM1
 				End With
 			Else
 				txtTekiCd.Text = ""

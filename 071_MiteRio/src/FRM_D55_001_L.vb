@@ -89,9 +89,9 @@ Partial Public Class FRM_D55_001
             Call SpdReNumber()                                                                      '行番号の振り直し
 
             Call HideEditor(True)                                                                   'エディタを隠し
-            ' Puts the editor on the BANGOU cell (Dan 0, Retu 1) of the block that starts at
+            ' Puts the editor on the HIN_CD cell (Dan 0, Retu 1) of the block that starts at
             ' lngFirstRow, not on the column that was current before.
-            Call ShowEditor(lngFirstRow + m_SpdInfo.Fld(fldId.BANGOU).Dan, m_SpdInfo.Fld(fldId.BANGOU).Retu, True)
+            Call ShowEditor(lngFirstRow + m_SpdInfo.Fld(fldId.HIN_CD).Dan, m_SpdInfo.Fld(fldId.HIN_CD).Retu, True)
 
             Call RefreshTotal(-1)                                                                   'フッター部分の更新
             Call ChangeKosinBtnStateToCanUse()                                                      '更新系ボタンを「利用可」の状態とする
@@ -385,7 +385,7 @@ Partial Public Class FRM_D55_001
                     '項目毎情報・位置情報によるテーブル表示初期化
 
                     Select Case lngRow
-                        Case fldId.CHECK
+                        Case fldId.DelChk
                             ' Spans both sub-rows of the record, and is skipped so the cursor
                             ' never lands on the check box.
                             .RowSpan = 2            '何行分の横幅があるか
@@ -394,12 +394,12 @@ Partial Public Class FRM_D55_001
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_CHK
                             .ValueAsNewRow = False
-                        Case fldId.BANGOU
+                        Case fldId.HIN_CD
                             .CellStyleNm = C_STYLENAME_TEXT
                             .Retu = 1
                             .Dan = 0
                             .ValueAsNewRow = ""
-                        Case fldId.SYOHIN_CD
+                        Case fldId.Hin_HIN_NM
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ColSpan = 2            '何列分の横幅があるか
                             .Retu = 1
@@ -410,14 +410,14 @@ Partial Public Class FRM_D55_001
                             .Retu = 2
                             .Dan = 0
                             .ValueAsNewRow = ""
-                        Case fldId.GENM_ZAIKO_SU
+                        Case fldId.MI_SEIBI_SUR
                             .CellStyleNm = C_STYLENAME_SUR
                             .Retu = 3
                             .Dan = 0
                             ' Quantity fields default to a Decimal zero, while the integer-style
                             ' fields below use an Integer zero.
                             .ValueAsNewRow = 0D
-                        ' Shares column 3 with GENM_ZAIKO_SU: one sits in the upper sub-row and
+                        ' Shares column 3 with MI_SEIBI_SUR: one sits in the upper sub-row and
                         ' the other in the lower.
                         Case fldId.SUR
                             .CellStyleNm = C_STYLENAME_SUR
@@ -429,7 +429,7 @@ Partial Public Class FRM_D55_001
                             .Retu = 4
                             .Dan = 1
                             .ValueAsNewRow = ""
-                        Case fldId.SYANAI_SEIBI_1_KEKKA
+                        Case fldId.SYANAI_SEIBI_1_ZAN_SUR
                             .CellStyleNm = C_STYLENAME_SUR
                             .Retu = 7
                             .Dan = 0
@@ -439,7 +439,7 @@ Partial Public Class FRM_D55_001
                             .Retu = 7
                             .Dan = 1
                             .ValueAsNewRow = 0D
-                        Case fldId.SYANAI_SEIBI_2_KEKKA
+                        Case fldId.SYANAI_SEIBI_2_ZAN_SUR
                             .CellStyleNm = C_STYLENAME_SUR
                             .Retu = 8
                             .Dan = 0
@@ -449,7 +449,7 @@ Partial Public Class FRM_D55_001
                             .Retu = 8
                             .Dan = 1
                             .ValueAsNewRow = 0D
-                        Case fldId.SYANAI_SEIBI_3_KEKKA
+                        Case fldId.SYANAI_SEIBI_3_ZAN_SUR
                             .CellStyleNm = C_STYLENAME_SUR
                             .Retu = 9
                             .Dan = 0
@@ -502,23 +502,23 @@ Partial Public Class FRM_D55_001
                     .CanEditAsNewRow = False    '新規レコード時に編集可能にする場合「True」、通常は「False」
 
                     Select Case lngRow
-                        Case fldId.TAI_KEI
+                        Case fldId.SEIBI_MEI_SEQ
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = 0
-                        Case fldId.JYU_KEI
+                        Case fldId.KENSYU_DATA_NO
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = 0
-                        Case fldId.SYARYO_NO
+                        Case fldId.KENSYU_MEI_SEQ
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = 0
-                        Case fldId.DISP_SYARYO_NO
+                        Case fldId.Hin_JIGYOU_CD
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
-                        Case fldId.ZAIKO_YOUHI
+                        Case fldId.Hin_ZAIKO_YOUHI
                             .CellStyleNm = C_STYLENAME_INTEGER
                             ' A new row starts with the NotNeed value.
                             .ValueAsNewRow = FKDef.genmZaikoYouhi.NotNeed
-                        Case fldId.HIKIATE_SU
+                        Case fldId.Hin_TANPIN_FL
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = 0
                         Case Else

@@ -322,7 +322,7 @@ RtnLbl:
                 ' set and the selection survive until the next show. System-driven closes above
                 ' always close for real. The row is remembered as -1 when nothing is selected; in
                 ' multi-select mode only the first selection's row is kept.
-                If m_SansyoInfo.LetFormClose = False Then
+                If FK03Seb.m_SansyoInfo.LetFormClose = False Then
                     With Me.spd1_Main
                         If m_InitialCond.CanMultiSelect Then
                             If .SelectionCount > 0 Then

@@ -204,4 +204,20 @@ Public Module MstDef
         Return PI_List(PI_Combo.SelectedIndex).value
     End Function
 
+    ' Merged for F01 (MDL_F01_Chokuso): 直送先(M34_CHOKUSOSAKI)の項目の桁数と使用区分
+    Public Const LEN_CHOKUSO_CD As Integer = 14
+    Public Const LEN_KANA_NAME As Integer = 100
+    Public Const LEN_NAME1 As Integer = 100
+    Public Const LEN_NAME2 As Integer = 100
+    Public Const LEN_KEISYO_NAME As Integer = 4
+    Public Const LEN_CHOKUSO_RM As Integer = 20
+    Public Const LEN_POST_NO As Integer = 8
+    Public Const LEN_ADR As Integer = 100
+    Public Const LEN_TELNO As Integer = 15
+    Public Const LEN_FAXNO As Integer = 15
+    Public Const LEN_MAIL As Integer = 50
+    Public Const LEN_URL As Integer = 50
+    Public Const LEN_BIKOU As Integer = 40
+    Public Const DEF_SIYO_KBN_HUKATUYOU As Integer = 0     '使用しない
+    Public Const DEF_SIYO_KBN_HATUSIN As Integer = 1       '使用する
 End Module

@@ -61,9 +61,9 @@ Module MDL_F01_Chokuso
 
         Const THIS_METHOD_NAME As String = "Import_Chokuso"
 
-        ' rtn stays BEF_READ until after Commit, so every Exit Try and every exception ends in the
+        ' rtn stays Com01Def.C_ERR until after Commit, so every Exit Try and every exception ends in the
         ' Finally rollback.
-        Dim rtn As Integer = BEF_READ
+        Dim rtn As Integer = Com01Def.C_ERR
         Dim blnTran As Boolean = False
         Try
             PO_ErrMsg = ""
@@ -83,7 +83,7 @@ Module MDL_F01_Chokuso
             Dim InputLine As String()
             ' Code page 932 is Shift_JIS and 65001 is UTF-8, so any other setting is read as
             ' UTF-8. The whole file is read before the transaction starts.
-            If m_txtCharactorCode = MyEncorde.Cord_Shift_JIS Then
+            If m_txtCharactorCode = 0 Then
                 InputLine = IO.File.ReadAllLines(PI_FilePath, Encoding.GetEncoding(932))
             Else
                 InputLine = IO.File.ReadAllLines(PI_FilePath, Encoding.GetEncoding(65001))
@@ -98,16 +98,16 @@ Module MDL_F01_Chokuso
             End If
 
             '必ず取得するマスターの検索処理
-            If GetMasterList_NeedAlways(PO_ErrMsg) <> DEF_READ Then Exit Try
+            If GetMasterList_NeedAlways(PO_ErrMsg) <> Com01Def.C_OK Then Exit Try
 
             'インポートファイルに項目があったときのみ取得するマスタの検索処理
-            If GetOtherMaster(PO_ErrMsg) <> DEF_READ Then Exit Try
+            If GetOtherMaster(PO_ErrMsg) <> Com01Def.C_OK Then Exit Try
 
             '初期化
             m_frmSyori.SetBarValue(InputLine.Length, 0, 0)
 
             '(4) 全体をトランザクション開始
-            If gcnnMain.BeginTrans() <> DEF_READ Then
+            If gcnnMain.BeginTrans() <> Com01Def.C_OK Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Try
             End If
@@ -122,7 +122,7 @@ Module MDL_F01_Chokuso
                 Dim rec As New CLS_M34_Chokuso.gtypChokuso
 
                 '(5) データ行の解析
-                If CheckDataLine(InputLine(i), rec, PO_ErrMsg) <> DEF_READ Then
+                If CheckDataLine(InputLine(i), rec, PO_ErrMsg) <> Com01Def.C_OK Then
                     ' i is zero-based, so index 4 is reported as "5行目", matching the line number
                     ' in the file.
                     PO_ErrMsg = CStr(i + 1) & "行目" & vbCrLf & PO_ErrMsg
@@ -130,7 +130,7 @@ Module MDL_F01_Chokuso
                 End If
 
                 '(6) データ解析内容をもとにインポート処理
-                If Kousin(rec, PO_ErrMsg) <> DEF_READ Then
+                If Kousin(rec, PO_ErrMsg) <> Com01Def.C_OK Then
                     PO_ErrMsg = CStr(i + 1) & "行目" & vbCrLf & PO_ErrMsg
                     Exit Try
                 End If
@@ -138,7 +138,7 @@ Module MDL_F01_Chokuso
                 m_frmSyori.CountUp(3)
                 Application.DoEvents()
 
-                ' Cancelling leaves rtn at BEF_READ, so rows already written in this run are
+                ' Cancelling leaves rtn at Com01Def.C_ERR, so rows already written in this run are
                 ' rolled back too and nothing is partly imported.
                 If m_frmSyori.CancelClicked = True Then
                     PO_ErrMsg = "処理を中止しました。"
@@ -150,7 +150,7 @@ Module MDL_F01_Chokuso
             gcnnMain.Commit()
             blnTran = False
 
-            rtn = DEF_READ
+            rtn = Com01Def.C_OK
 
         Catch ex As Exception
             ' Frame 0 is the method running this line, so the message names this method and its
@@ -164,7 +164,7 @@ Module MDL_F01_Chokuso
         Finally
             ' Only a failed run with an open transaction rolls back; after a commit blnTran is
             ' already False.
-            If rtn <> DEF_READ And blnTran = True Then
+            If rtn <> Com01Def.C_OK And blnTran = True Then
                 gcnnMain.RollBack()
                 blnTran = False
             End If
@@ -176,7 +176,7 @@ Module MDL_F01_Chokuso
     '必ず取得するマスタの検索処理
     Private Function GetMasterList_NeedAlways(ByRef PO_ErrMsg As String) As Integer
         Const THIS_METHOD_NAME As String = "GetMasterList_NeedAlways"
-        Dim rtn As Integer = BEF_READ
+        Dim rtn As Integer = Com01Def.C_ERR
 
         Try
             'メンバー変数初期化
@@ -194,7 +194,7 @@ Module MDL_F01_Chokuso
                 Exit Try
             End If
 
-            Return DEF_READ
+            Return Com01Def.C_OK
         Catch ex As Exception
             Dim st As New System.Diagnostics.StackTrace()
             Dim sf As System.Diagnostics.StackFrame = st.GetFrame(0)
@@ -210,7 +210,7 @@ Module MDL_F01_Chokuso
     'インポートファイルに項目がある場合のみ検索するデータ
     Private Function GetOtherMaster(ByRef PO_ErrMsg As String) As Integer
         Const THIS_METHOD_NAME As String = "GetOtherMaster"
-        Dim rtn As Integer = BEF_READ
+        Dim rtn As Integer = Com01Def.C_ERR
 
         Try
             'メンバー変数初期化
@@ -231,16 +231,16 @@ Module MDL_F01_Chokuso
                         m_clsSirsk = New CLS_M42_Sirsk(gcnnMain)
                         ' Only a negative result aborts. The lookup in CheckDataLine runs only for
                         ' this same column, so the list is always loaded before it is searched.
-                        If m_clsSirsk.GetSirsk(m_lstSirsk, PO_ErrMsg) < DEF_READ Then Exit Try
+                        If m_clsSirsk.GetSirsk(m_lstSirsk, PO_ErrMsg) < Com01Def.C_OK Then Exit Try
 
                     Case MyId.JIGYOU_CD
                         '事業所マスタの検索処理
                         m_clsJigyou = New CLS_M20_Jigyou(gcnnMain)
-                        If m_clsJigyou.GetJigyou(m_lstJigyou, PO_ErrMsg) < DEF_READ Then Exit Try
+                        If m_clsJigyou.GetJigyou(m_lstJigyou, PO_ErrMsg) < Com01Def.C_OK Then Exit Try
                 End Select
             Next
 
-            Return DEF_READ
+            Return Com01Def.C_OK
         Catch ex As Exception
             Dim st As New System.Diagnostics.StackTrace()
             Dim sf As System.Diagnostics.StackFrame = st.GetFrame(0)
@@ -270,7 +270,7 @@ Module MDL_F01_Chokuso
 
         Const THIS_METHOD_NAME As String = "CheckDataLine"
         Dim rtnSub As Integer
-        Dim rtn As Integer = BEF_READ
+        Dim rtn As Integer = Com01Def.C_ERR
         Dim chkString As String()
         Dim Im As String = ""
 
@@ -295,7 +295,7 @@ Module MDL_F01_Chokuso
             chkString = Nothing
             ' Split does not honour quotes: a comma inside a quoted field splits it in two and
             ' shifts every later column.
-            If m_txtSeparator = MySeparator.Separator_Tab Then
+            If m_txtSeparator = 0 Then
                 '区切り文字タブ
                 chkString = PI_Line.Split(vbTab)
             Else
@@ -403,10 +403,10 @@ Module MDL_F01_Chokuso
                         '各マスタに追加する情報の再定義　使われる項目のみ
                         'レコードの存在チェック
                         m_existMyRec = False
-                        ' DEF_READ means the row exists and DEF_EXCEPT_NOEXIST_OR means a new
+                        ' Com01Def.C_OK means the row exists and Com01Def.C_ERR_NODATA means a new
                         ' code. Any other result aborts with the message set by the call.
                         rtnSub = m_clsChokuso.FncLockMyRec(PO_Struct.CD, PO_ErrMsg, -1)
-                        If rtnSub = DEF_READ Then
+                        If rtnSub = Com01Def.C_OK Then
                             ' 直送先マスタの情報を取得
                             m_existMyRec = True
                             rtnSub = m_clsChokuso.GetOneChokuso(PO_Struct.CD, _
@@ -416,8 +416,8 @@ Module MDL_F01_Chokuso
                                                                )
                             ' All finds the record whatever its 使用区分, so a code marked as unused
                             ' is updated rather than inserted again.
-                            If rtnSub < DEF_READ Then Exit Try
-                        ElseIf rtnSub = DEF_EXCEPT_NOEXIST_OR Then
+                            If rtnSub < Com01Def.C_OK Then Exit Try
+                        ElseIf rtnSub = Com01Def.C_ERR_NODATA Then
                             m_existMyRec = False
                         Else
                             Exit Try
@@ -594,7 +594,7 @@ Module MDL_F01_Chokuso
                 PO_Struct.INPMAN = gstrInpMan
             End If
 
-            Return DEF_READ
+            Return Com01Def.C_OK
 
         Catch ex As Exception
             Dim st As New System.Diagnostics.StackTrace()
@@ -620,7 +620,7 @@ Module MDL_F01_Chokuso
                            ) As Integer
 
         Const THIS_METHOD_NAME As String = "Kousin"
-        Dim rtn As Integer = BEF_READ
+        Dim rtn As Integer = Com01Def.C_ERR
 
         Try
             'メンバー変数初期化
@@ -628,16 +628,16 @@ Module MDL_F01_Chokuso
 
             '直送先マスタの追加・更新
             If m_existMyRec = False Then
-                If m_clsChokuso.FncInsert(PI_Struct, False, PO_ErrMsg) < DEF_READ Then Exit Try
+                If m_clsChokuso.FncInsert(PI_Struct, False, PO_ErrMsg) < Com01Def.C_OK Then Exit Try
                 ' The counters are reset only at the start of Import_Chokuso, so after a rollback
                 ' they still count rows that were undone.
                 m_insCnt += 1
             Else
-                If m_clsChokuso.FncUpdate(PI_Struct, False, PO_ErrMsg) < DEF_READ Then Exit Try
+                If m_clsChokuso.FncUpdate(PI_Struct, False, PO_ErrMsg) < Com01Def.C_OK Then Exit Try
                 m_updCnt += 1
             End If
 
-            Return DEF_READ
+            Return Com01Def.C_OK
         Catch ex As Exception
             Dim st As New System.Diagnostics.StackTrace()
             Dim sf As System.Diagnostics.StackFrame = st.GetFrame(0)
@@ -660,7 +660,7 @@ Module MDL_F01_Chokuso
     Public Function SetListChokusoItem(ByRef PO_ListView As ListView, ByRef PO_ErrMsg As String) As Integer
 
         Const THIS_METHOD_NAME As String = "SetListChokusoItem"
-        Dim rtn As Integer = BEF_READ
+        Dim rtn As Integer = Com01Def.C_ERR
 
         Try
             'メンバー変数初期化
@@ -741,7 +741,7 @@ Module MDL_F01_Chokuso
                 PO_ListView.Items.Add(itm)
             Next
 
-            Return DEF_READ
+            Return Com01Def.C_OK
 
         Catch ex As Exception
             Dim st As New System.Diagnostics.StackTrace()

@@ -69,7 +69,7 @@ Module MDL_F01_ExtraTnk
             Dim rowData As String() = Nothing
 
             ' Code page 932 is Shift_JIS and 65001 is UTF-8.
-            If (m_txtCharactorCode) = iTxtCharactorCode.Shift_JIS Then
+            If m_txtCharactorCode = 0 Then
                 rowData = IO.File.ReadAllLines(PI_FilePath, System.Text.Encoding.GetEncoding(932))
             Else
                 rowData = IO.File.ReadAllLines(PI_FilePath, System.Text.Encoding.GetEncoding(65001))
@@ -277,7 +277,7 @@ Module MDL_F01_ExtraTnk
             PO_Struct.Initialize()
             Dim arrData As String() = Nothing
 
-            If (m_txtSeparator) = iTxtSeparator.Tab Then
+            If m_txtSeparator = 0 Then
                 arrData = PI_Line.Split(vbTab)
             Else
                 arrData = PI_Line.Split(",")

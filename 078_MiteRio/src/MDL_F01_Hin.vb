@@ -716,7 +716,7 @@ Module MDL_F01_Hin
                     Case MyId.SUNPOU_3_TANI
                         ' These columns are refused outright while gunyUSE_SUNPOU_3 is NotUse,
                         ' even with a blank value.
-                        If gunyUSE_SUNPOU_3 = FKDef.genmUseSunpou3.NotUse Then
+                        If gunyUSE_SUNPOU_3 = FKDef.genmKyokaKbn.Nasi Then
                             PO_ErrMsg = "運用設定の寸法３を使用するの設定が【しない】の場合は寸法３単位を指定することはできません"
                             Exit Try
                         End If
@@ -789,7 +789,7 @@ Module MDL_F01_Hin
 
                     Case MyId.SUNPOU_3
                         preMsg = "寸法３  (" & CStr(ix + 1) & "列目)  "
-                        If gunyUSE_SUNPOU_3 = FKDef.genmUseSunpou3.NotUse Then
+                        If gunyUSE_SUNPOU_3 = FKDef.genmKyokaKbn.Nasi Then
                             PO_ErrMsg = "運用設定の寸法３を使用するの設定が【しない】の場合は寸法３を指定することはできません"
                             Exit Try
                         End If
@@ -860,7 +860,7 @@ Module MDL_F01_Hin
                         ' A blank date is allowed and stored blank; only a non-blank value must
                         ' pass Com06_CheckYmd.
                         If wkVal <> "" Then
-                            If Com06_CheckYmd(wkVal) <> Com01Def.Com06Err.Norm Then
+                            If Com06_CheckYmd(wkVal) <> Com01Def.C_OK Then
                                 PO_ErrMsg = "売上単価変更日 (" & CStr(ix + 1) & "列目) が正しい日付ではありません" & _
                                             "     値 = " & wkVal
                                 Exit Try
@@ -953,7 +953,7 @@ Module MDL_F01_Hin
                         PO_Struct.HYOMEN_CD = wkVal
 
                     Case MyId.KANSEIHIN_FL
-                        If wkVal <> CStr(genmKanseihinFl.Kansei) And wkVal <> CStr(genmKanseihinFl.Normal) Then
+                        If wkVal <> CStr(genmKanseihinFl.Kanseihin) And wkVal <> CStr(genmKanseihinFl.Normal) Then
                             PO_ErrMsg = "完成品区分  (" & CStr(ix + 1) & "列目)  に「0」「1」以外の値が指定されています" & _
                                         "     値 = " & wkVal
                             Exit Try
@@ -964,7 +964,7 @@ Module MDL_F01_Hin
                         ' so they may not become normal items. The check uses PO_Struct.CD, which
                         ' is set only if HIN_CD came earlier in this line. Restating an item's
                         ' current kind passes.
-                        If wkVal = CStr(genmKanseihinFl.Kansei) AndAlso m_lstHinNormal.IndexOf(PO_Struct.CD.Trim) <> -1 Then
+                        If wkVal = CStr(genmKanseihinFl.Kanseihin) AndAlso m_lstHinNormal.IndexOf(PO_Struct.CD.Trim) <> -1 Then
                             PO_ErrMsg = " (" & CStr(ix + 1) & "列目) " & "既に通常商品として、構成品登録または生産入力されているため、完成品区分の変更はできません "
                             Exit Try
                         End If
@@ -1124,7 +1124,7 @@ Module MDL_F01_Hin
                                 ' A code only counts when its usage flag for this purpose is
                                 ' SiyoOn. A registered code that is not enabled for ordering is
                                 ' rejected like an unknown one.
-                                If m_lstHinSyu(jx).SIYO_HTU = FKDef.genmHinSyuSiyo.SiyoOn And _
+                                If m_lstHinSyu(jx).SIYO_KBN = FKDef.genmHinSyuSiyo.SiyoOn And _
                                    m_lstHinSyu(jx).CD.Trim = wkVal Then
                                     wkExist = True
                                     Exit For
@@ -1143,7 +1143,7 @@ Module MDL_F01_Hin
                         If wkVal <> "" Then
                             wkExist = False
                             For jx As Integer = 0 To m_lstHinSyu.Count - 1
-                                If m_lstHinSyu(jx).SIYO_SIR = FKDef.genmHinSyuSiyo.SiyoOn And _
+                                If m_lstHinSyu(jx).SIYO_KBN = FKDef.genmHinSyuSiyo.SiyoOn And _
                                 m_lstHinSyu(jx).CD.Trim = wkVal Then
                                     wkExist = True
                                     Exit For
@@ -1162,7 +1162,7 @@ Module MDL_F01_Hin
                         If wkVal <> "" Then
                             wkExist = False
                             For jx As Integer = 0 To m_lstHinSyu.Count - 1
-                                If m_lstHinSyu(jx).SIYO_JYU = FKDef.genmHinSyuSiyo.SiyoOn And _
+                                If m_lstHinSyu(jx).SIYO_KBN = FKDef.genmHinSyuSiyo.SiyoOn And _
                                 m_lstHinSyu(jx).CD.Trim = wkVal Then
                                     wkExist = True
                                     Exit For
@@ -1181,7 +1181,7 @@ Module MDL_F01_Hin
                         If wkVal <> "" Then
                             wkExist = False
                             For jx As Integer = 0 To m_lstHinSyu.Count - 1
-                                If m_lstHinSyu(jx).SIYO_URI = FKDef.genmHinSyuSiyo.SiyoOn And _
+                                If m_lstHinSyu(jx).SIYO_KBN = FKDef.genmHinSyuSiyo.SiyoOn And _
                                 m_lstHinSyu(jx).CD.Trim = wkVal Then
                                     wkExist = True
                                     Exit For
@@ -1200,7 +1200,7 @@ Module MDL_F01_Hin
                         If wkVal <> "" Then
                             wkExist = False
                             For jx As Integer = 0 To m_lstHinSyu.Count - 1
-                                If m_lstHinSyu(jx).SIYO_NSK = FKDef.genmHinSyuSiyo.SiyoOn And _
+                                If m_lstHinSyu(jx).SIYO_KBN = FKDef.genmHinSyuSiyo.SiyoOn And _
                                 m_lstHinSyu(jx).CD.Trim = wkVal Then
                                     wkExist = True
                                     Exit For
@@ -1219,7 +1219,7 @@ Module MDL_F01_Hin
                         If wkVal <> "" Then
                             wkExist = False
                             For jx As Integer = 0 To m_lstHinSyu.Count - 1
-                                If m_lstHinSyu(jx).SIYO_NSK = FKDef.genmHinSyuSiyo.SiyoOn And _
+                                If m_lstHinSyu(jx).SIYO_KBN = FKDef.genmHinSyuSiyo.SiyoOn And _
                                 m_lstHinSyu(jx).CD.Trim = wkVal Then
                                     wkExist = True
                                     Exit For
@@ -1389,14 +1389,14 @@ Module MDL_F01_Hin
                         ElseIf PO_Struct.LOT_FL = genmLotFl.Normal Then
                             If _
                                wkVal <> CStr(genmTanaHou.StandardCost) And _
-                               wkVal <> CStr(genmTanaHou.LastPurchase) And _
-                               wkVal <> CStr(genmTanaHou.TotalAvg) And _
-                              wkVal <> CStr(genmTanaHou.MovingAvg) Then
+                               wkVal <> CStr(genmTanaHou.LastSir) And _
+                               wkVal <> CStr(genmTanaHou.MonthlySoukoAve) And _
+                              wkVal <> CStr(genmTanaHou.SoukoMovingAvg) Then
                                 PO_ErrMsg = "棚卸評価法  (" & CStr(ix + 1) & "列目)  に " & _
                                             CStr(genmTanaHou.StandardCost) & ", " & _
-                                             CStr(genmTanaHou.LastPurchase) & ", " & _
-                                             CStr(genmTanaHou.TotalAvg) & ", " & _
-                                             CStr(genmTanaHou.MovingAvg) & _
+                                             CStr(genmTanaHou.LastSir) & ", " & _
+                                             CStr(genmTanaHou.MonthlySoukoAve) & ", " & _
+                                             CStr(genmTanaHou.SoukoMovingAvg) & _
                                              " 以外の値が指定されています" & _
                                             "     値 = " & wkVal
                                 Exit Try
@@ -1416,14 +1416,14 @@ Module MDL_F01_Hin
                         ElseIf PO_Struct.LOT_FL = genmLotFl.Normal Then
                             If _
                                wkVal <> CStr(genmGenkaHou.StandardCost) And _
-                               wkVal <> CStr(genmGenkaHou.LastPurchase) And _
-                               wkVal <> CStr(genmGenkaHou.MovingAvg) And _
-                              wkVal <> CStr(genmGenkaHou.TotalAvg) Then
+                               wkVal <> CStr(genmGenkaHou.LastSir) And _
+                               wkVal <> CStr(genmGenkaHou.SoukoMovingAvg) And _
+                              wkVal <> CStr(genmGenkaHou.MonthlySoukoAve) Then
                                 PO_ErrMsg = "売上原価計算法  (" & CStr(ix + 1) & "列目)  に " & _
                                             CStr(genmGenkaHou.StandardCost) & ", " & _
-                                             CStr(genmGenkaHou.LastPurchase) & ", " & _
-                                             CStr(genmGenkaHou.TotalAvg) & ", " & _
-                                             CStr(genmGenkaHou.MovingAvg) & _
+                                             CStr(genmGenkaHou.LastSir) & ", " & _
+                                             CStr(genmGenkaHou.MonthlySoukoAve) & ", " & _
+                                             CStr(genmGenkaHou.SoukoMovingAvg) & _
                                              " 以外の値が指定されています" & _
                                             "     値 = " & wkVal
                                 Exit Try
@@ -1678,9 +1678,9 @@ Module MDL_F01_Hin
                         PO_Struct.TANI_JUR = CDec(wkVal)
 
                     Case MyId.KNG_HSU_FL
-                        If (wkVal <> CStr(genmKngHsuFl.Kirisute) And _
-                            wkVal <> CStr(genmKngHsuFl.Kiriage) And _
-                           wkVal <> CStr(genmKngHsuFl.Sisyagonyu)) Then
+                        If (wkVal <> CStr(genmKngHsuFl.Down) And _
+                            wkVal <> CStr(genmKngHsuFl.Up) And _
+                           wkVal <> CStr(genmKngHsuFl.UpDown)) Then
                             PO_ErrMsg = "金額端数区分  (" & CStr(ix + 1) & "列目)  に " & 0 & ", " & 1 & ", " & 2 & " 以外の値が指定されています" & _
                                         "     値 = " & wkVal
                             Exit Try
@@ -1688,10 +1688,10 @@ Module MDL_F01_Hin
                         PO_Struct.KNG_HSU_FL = CType(wkVal, FKDef.genmKngHsuFl)
 
                     Case MyId.JUR_HSU_FL
-                        If (wkVal <> CStr(genmJurHsuFl.Marume) And _
-                            wkVal <> CStr(genmJurHsuFl.Marume_4Shisyagonyu) And _
-                            wkVal <> CStr(genmJurHsuFl.KetaMarume_Setteisiyo) And _
-                           wkVal <> CStr(genmJurHsuFl.KetaKirisute_Setteisiyo)) Then
+                        If (wkVal <> CStr(genmJurHsuFl.MarumeJis) And _
+                            wkVal <> CStr(genmJurHsuFl.MarumeUpDown) And _
+                            wkVal <> CStr(genmJurHsuFl.UnyouJis) And _
+                           wkVal <> CStr(genmJurHsuFl.UnyouDown)) Then
                             PO_ErrMsg = "重量丸め区分  (" & CStr(ix + 1) & "列目)  " & _
                                         "に " & 0 & ", " & 1 & ", " & 2 & ", " & 3 & _
                                         " 以外の値が指定されています" & _
@@ -1701,8 +1701,8 @@ Module MDL_F01_Hin
                         PO_Struct.JUR_HSU_FL = CType(wkVal, FKDef.genmJurHsuFl)
 
                     Case MyId.SUR_KANRI_KBN
-                        If wkVal <> CStr(genmSurKanriKbn.Suryo) And _
-                           wkVal <> CStr(genmSurKanriKbn.Jyuryo) Then
+                        If wkVal <> CStr(genmSurKanriKbn.KanriSur) And _
+                           wkVal <> CStr(genmSurKanriKbn.KanriJur) Then
                             PO_ErrMsg = "在庫単価区分  (" & CStr(ix + 1) & "列目)  " & _
                                         "に " & 0 & ", " & 1 & _
                                         " 以外の値が指定されています" & _
@@ -1867,8 +1867,8 @@ Module MDL_F01_Hin
                         PO_Struct.DAIJIN_KARI_HJO = wkVal
 
                     Case MyId.SIYO_KBN
-                        If wkVal <> CStr(genmSiyoKbn.Siyo) And _
-                           wkVal <> CStr(genmSiyoKbn.Sakujo) Then
+                        If wkVal <> CStr(genmSiyoKbn.SiyoOn) And _
+                           wkVal <> CStr(genmSiyoKbn.SiyoOff) Then
                             PO_ErrMsg = "使用区分  (" & CStr(ix + 1) & "列目)  に " & 0 & ", " & 1 & " 以外の値が指定されています" & _
                                         "     値 = " & wkVal
                             Exit Try

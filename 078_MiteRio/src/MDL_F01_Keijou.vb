@@ -36,7 +36,7 @@ Module MDL_F01_Keijou
 		'********************************************************************************
 		Const Fn_NAME As String = "Public Function Import_Keijou"
 
-		Dim efn As Integer = gCst_Err
+		Dim efn As Integer = Com01Def.C_ERR
 
 		Dim sqlTransKeijou As Boolean = False
 
@@ -88,7 +88,7 @@ Module MDL_F01_Keijou
             '-----------------------------------------------------
             '-- マスタ取得
             '-----------------------------------------------------
-            If GetMasterList_NeedAlways(PO_ErrMsg) <> gCst_Normal Then GoTo Exit_Function
+            If GetMasterList_NeedAlways(PO_ErrMsg) <> Com01Def.C_OK Then GoTo Exit_Function
 
 
             '-----------------------------------------------------
@@ -101,7 +101,7 @@ Module MDL_F01_Keijou
             '----------------------------------------------------
             '--  トランザクション開始
             '----------------------------------------------------
-            If gcnnMain.BeginTrans <> gCst_Normal Then
+            If gcnnMain.BeginTrans <> Com01Def.C_OK Then
                 '戻り値エラーの場合
 
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
@@ -116,13 +116,13 @@ Module MDL_F01_Keijou
             For ixLine As Integer = PI_IdLineNo To aryFileAll.Length - 1
                 Dim udt_Keijou As CLS_M12_KEIJOU.gtypKeijou : udt_Keijou = New CLS_M12_KEIJOU.gtypKeijou
 
-                If CheckDataLine(aryFileAll(ixLine), udt_Keijou, PO_ErrMsg) <> gCst_Normal Then
+                If CheckDataLine(aryFileAll(ixLine), udt_Keijou, PO_ErrMsg) <> Com01Def.C_OK Then
                     PO_ErrMsg = (ixLine + 1).ToString & "行目" & ControlChars.NewLine & PO_ErrMsg
                     GoTo Exit_Function
                 End If
 
 
-                If Kousin(udt_Keijou, PO_ErrMsg) <> gCst_Normal Then
+                If Kousin(udt_Keijou, PO_ErrMsg) <> Com01Def.C_OK Then
                     PO_ErrMsg = (ixLine + 1).ToString & "行目" & ControlChars.NewLine & PO_ErrMsg
                     GoTo Exit_Function
                 End If
@@ -142,7 +142,7 @@ Module MDL_F01_Keijou
             sqlTransKeijou = False
 
 
-            efn = gCst_Normal
+            efn = Com01Def.C_OK
 
 ' The label sits inside the Try, so each GoTo still passes through Finally and its rollback check.
 Exit_Function:
@@ -157,7 +157,7 @@ Exit_Function:
             ' Rollback runs for every failed exit (a GoTo, an exception or a cancel) but never
             ' after Commit, because sqlTransKeijou is cleared there; one bad row therefore undoes
             ' every row already written in this import.
-            If efn <> gCst_Normal And sqlTransKeijou = True Then
+            If efn <> Com01Def.C_OK And sqlTransKeijou = True Then
                 gcnnMain.RollBack()
                 sqlTransKeijou = False
             End If
@@ -175,7 +175,7 @@ Exit_Function:
         '--------------------------------------------------------------------------------
         Const Fn_Name As String = "Private Function GetMasterList_NeedAlways(ByRef PO_ErrMsg As String) As Integer"
 
-        Dim ret As Integer = gCst_Err
+        Dim ret As Integer = Com01Def.C_ERR
 
         Try
             PO_ErrMsg = ""
@@ -193,7 +193,7 @@ Exit_Function:
                 GoTo Exit_Function
             End If
 
-            ret = gCst_Normal
+            ret = Com01Def.C_OK
 
         Catch ex As Exception
             Dim st As StackFrame = (New StackTrace).GetFrame(0)
@@ -213,13 +213,13 @@ Exit_Function:
 									ByRef PO_ErrMsg As String) As Integer
 		'********************************************************************************
 		'*	処理概要	:	項目行の１行をチェック
-		'*	戻り値		:	gCst_Normal : 正常
-        '*                  gCst_Err    : エラー発生
+		'*	戻り値		:	Com01Def.C_OK : 正常
+        '*                  Com01Def.C_ERR    : エラー発生
 		'********************************************************************************
 		Const Fn_NAME As String = "Private Function CheckDataLine"
 
 		Dim rtn As Integer
-		Dim efn As Integer = gCst_Err
+		Dim efn As Integer = Com01Def.C_ERR
 
         Dim strColumnName As String
 		' The width check always uses Shift_JIS, whatever encoding the file was read with.
@@ -332,13 +332,13 @@ Exit_Function:
 							' as no stored row, which leads to an insert. Any other result aborts
 							' the row.
 							rtn = m_clsKeijou.FncLockMyRec(PO_Struct.KEIJOU_CD, PO_ErrMsg, -1)
-							If rtn = gCst_Normal Then
+							If rtn = Com01Def.C_OK Then
 								m_existMyRec = True
 
 								' The stored row is loaded into the structure here, so data
 								' columns after the code column override stored values.
 								rtn = m_clsKeijou.GetOneKeijou(PO_Struct.KEIJOU_CD, PO_Struct, PO_ErrMsg)
-								If rtn < gCst_Normal Then
+								If rtn < Com01Def.C_OK Then
 									GoTo Exit_Function
 								End If
 
@@ -412,7 +412,7 @@ Exit_Function:
             End If
 
 
-			efn = gCst_Normal
+			efn = Com01Def.C_OK
 
 Exit_Function:
 
@@ -433,7 +433,7 @@ Exit_Function:
 		'********************************************************************************
 		Const Fn_NAME As String = "Private Function Kousin"
 
-		Dim efn As Integer = gCst_Err
+		Dim efn As Integer = Com01Def.C_ERR
 
 		Try
 			PO_ErrMsg = ""
@@ -452,7 +452,7 @@ Exit_Function:
 			End If
 
 
-			efn = gCst_Normal
+			efn = Com01Def.C_OK
 
 Exit_Function:
 
@@ -473,7 +473,7 @@ Exit_Function:
 		'********************************************************************************
 		Const Fn_NAME As String = "Public Function SetListKeijouItem"
 
-		Dim efn As Integer = gCst_Err
+		Dim efn As Integer = Com01Def.C_ERR
 
 		Try
 			PO_ErrMsg = ""
@@ -514,7 +514,7 @@ Exit_Function:
 			Next
 
 
-			efn = gCst_Normal
+			efn = Com01Def.C_OK
 
 Exit_Function:
 

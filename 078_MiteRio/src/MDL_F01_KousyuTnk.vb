@@ -71,7 +71,7 @@ Module MDL_F01_KousyuTnk
     ''' <remarks></remarks>
     Public Function Import_KousyuTnk(ByVal PI_FilePath As String, ByVal PI_IdLineNo As Integer, ByRef PO_ErrMsg As String) As Integer
         '戻り値の初期化
-        Import_KousyuTnk = RTN_ERR
+        Import_KousyuTnk = Com01Def.C_ERR
         '前処理済みフラグ
         Dim flgKaishi As Boolean = False
 
@@ -230,7 +230,7 @@ Exit_Function:
     Private Function GetMasterList_NeedAlways(ByRef PO_ErrMsg As String) As Integer
 
         '戻り値の初期化
-        GetMasterList_NeedAlways = RTN_ERR
+        GetMasterList_NeedAlways = Com01Def.C_ERR
 
         Try
             'エラーメッセージの初期化
@@ -371,7 +371,7 @@ Exit_Function:
         Dim intRet As Integer
 
         '戻り値初期化
-        CheckDataLine = RTN_ERR
+        CheckDataLine = Com01Def.C_ERR
 
         Dim enc As Encoding = Encoding.GetEncoding("Shift_JIS")
 
@@ -875,7 +875,7 @@ Exit_Function:
     ''' <remarks></remarks>
     Private Function Kousin(ByRef PI_Struct As CLS_M59_KousyuTnk.gtypKousyuTnk, ByRef PO_ErrMsg As String) As Integer
         '戻り値の初期化
-        Kousin = RTN_ERR
+        Kousin = Com01Def.C_ERR
 
         ' Kousin trusts the m_existMyRec left by the CheckDataLine call for the same row. Nothing
         ' that looks up another key may run between the two calls.
@@ -976,7 +976,7 @@ Exit_Try:
     ''' <remarks></remarks>
     Public Function SetListKousyuTnkItem(ByRef PO_ListView As ListView, ByRef PO_ErrMsg As String) As Integer
         '戻り値初期化
-        SetListKousyuTnkItem = RTN_ERR
+        SetListKousyuTnkItem = Com01Def.C_ERR
 
         Try
             'エラーメッセージの初期化

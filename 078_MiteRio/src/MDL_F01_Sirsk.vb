@@ -401,7 +401,7 @@ Module MDL_F01_Sirsk
                 m_defaultKaisyuCd = m_lstKaisyu.Item(0).KAISYU_CD.Trim
             End If
 
-            GetMasterList_NeedAlways = ComConst.RTN_OK
+            GetMasterList_NeedAlways = Com01Def.C_OK
 
         Catch ex As Exception
 
@@ -458,7 +458,7 @@ Module MDL_F01_Sirsk
                 End Select
             Next
 
-            GetOtherMaster = ComConst.RTN_OK
+            GetOtherMaster = Com01Def.C_OK
 
         Catch ex As Exception
 
@@ -919,10 +919,10 @@ Module MDL_F01_Sirsk
 
                     Case MyId.SIME_TYPE
                         '締切
-                        If wrkSrc <> CStr(genmSimeType.Month) And
-                            wrkSrc <> CStr(genmSimeType.Week) And
+                        If wrkSrc <> CStr(genmSimeType.Tuki) And
+                            wrkSrc <> CStr(genmSimeType.Syu) And
                             wrkSrc <> CStr(genmSimeType.Tudo) Then
-                            PO_ErrMsg = "締切形式" & " (" & CStr(idx + 1) & "列目) に " & CStr(genmSimeType.Month) & "," & CStr(genmSimeType.Week) & "," & CStr(genmSimeType.Tudo) & " 以外の値が指定されています" & "     " & "値 = " & wrkSrc
+                            PO_ErrMsg = "締切形式" & " (" & CStr(idx + 1) & "列目) に " & CStr(genmSimeType.Tuki) & "," & CStr(genmSimeType.Syu) & "," & CStr(genmSimeType.Tudo) & " 以外の値が指定されています" & "     " & "値 = " & wrkSrc
                             Exit Try
                         End If
                         ' Enum-coded fields are compared as text against CStr of each allowed
@@ -1055,17 +1055,17 @@ Module MDL_F01_Sirsk
                         wrkTitle = "現掛区分" & " (" & CStr(idx + 1) & "列目) "
 
                         If wrkSrc <> CStr(genmGenKakeFl.Kake) And
-                            wrkSrc <> CStr(genmGenKakeFl.Genkin) Then
-                            PO_ErrMsg = wrkTitle & "に " & CStr(genmGenKakeFl.Kake) & "," & CStr(genmGenKakeFl.Genkin) & " 以外の値が指定されています" & "     " & "値 = " & wrkSrc
+                            wrkSrc <> CStr(genmGenKakeFl.Cash) Then
+                            PO_ErrMsg = wrkTitle & "に " & CStr(genmGenKakeFl.Kake) & "," & CStr(genmGenKakeFl.Cash) & " 以外の値が指定されています" & "     " & "値 = " & wrkSrc
                             Exit Try
                         End If
                         PO_Struct.GENKAKE_FL = CType(CInt(wrkSrc), genmGenKakeFl)
 
                     Case MyId.TESUURYO_FL
                         '手数料負担区分
-                        If wrkSrc <> CStr(genmTesuuryoFl.Toho) And
-                            wrkSrc <> CStr(genmTesuuryoFl.Sihsk) Then
-                            PO_ErrMsg = "手数料負担区分" & " (" & CStr(idx + 1) & "列目) に " & CStr(genmTesuuryoFl.Toho) & "," & CStr(genmTesuuryoFl.Sihsk) & " 以外の値が指定されています" & "     " & "値 = " & wrkSrc
+                        If wrkSrc <> CStr(genmTesuuryoFl.Touhou) And
+                            wrkSrc <> CStr(genmTesuuryoFl.Senpou) Then
+                            PO_ErrMsg = "手数料負担区分" & " (" & CStr(idx + 1) & "列目) に " & CStr(genmTesuuryoFl.Touhou) & "," & CStr(genmTesuuryoFl.Senpou) & " 以外の値が指定されています" & "     " & "値 = " & wrkSrc
                             Exit Try
                         End If
                         PO_Struct.TESUURYO_FL = CType(CInt(wrkSrc), genmTesuuryoFl)
@@ -1088,36 +1088,36 @@ Module MDL_F01_Sirsk
 
                     Case MyId.KAKOU_PRN_FL
                         '加工指示書種類
-                        If wrkSrc <> CStr(genmKakouPrnFl.Hutsu) And
-                            wrkSrc <> CStr(genmKakouPrnFl.Bunrui) Then
-                            PO_ErrMsg = "加工指示書種類" & " (" & CStr(idx + 1) & "列目) に " & CStr(genmKakouPrnFl.Hutsu) & "," & CStr(genmKakouPrnFl.Bunrui) & " 以外の値が指定されています" & "     " & "値 = " & wrkSrc
+                        If wrkSrc <> CStr(genmKakouPrnFl.Common) And
+                            wrkSrc <> CStr(genmKakouPrnFl.Nasi) Then
+                            PO_ErrMsg = "加工指示書種類" & " (" & CStr(idx + 1) & "列目) に " & CStr(genmKakouPrnFl.Common) & "," & CStr(genmKakouPrnFl.Nasi) & " 以外の値が指定されています" & "     " & "値 = " & wrkSrc
                             Exit Try
                         End If
                         PO_Struct.KAKOU_PRN_FL = CType(CInt(wrkSrc), genmKakouPrnFl)
 
                     Case MyId.CHU_PRN_FL
                         '注文書区分
-                        If wrkSrc <> CStr(genmChuPrnFL.Bunrui) And
-                            wrkSrc <> CStr(genmChuPrnFL.Hutsu) Then
-                            PO_ErrMsg = "注文書種類" & " (" & CStr(idx + 1) & "列目) に " & CStr(genmChuPrnFL.Bunrui) & "," & CStr(genmChuPrnFL.Hutsu) & " 以外の値が指定されています" & "     " & "値 = " & wrkSrc
+                        If wrkSrc <> CStr(genmChuPrnFL.Nasi) And
+                            wrkSrc <> CStr(genmChuPrnFL.Common) Then
+                            PO_ErrMsg = "注文書種類" & " (" & CStr(idx + 1) & "列目) に " & CStr(genmChuPrnFL.Nasi) & "," & CStr(genmChuPrnFL.Common) & " 以外の値が指定されています" & "     " & "値 = " & wrkSrc
                             Exit Try
                         End If
                         PO_Struct.CHU_PRN_FL = CType(CInt(wrkSrc), genmChuPrnFL)
 
                     Case MyId.SOKUDEN_FL
                         '即時発行区分
-                        If wrkSrc <> CStr(genmSokudenFl.Denpyou) And
+                        If wrkSrc <> CStr(genmSokudenFl.Kinou) And
                             wrkSrc <> CStr(genmSokudenFl.Sokuden) Then
-                            PO_ErrMsg = "即時発行区分" & " (" & CStr(idx + 1) & "列目) に " & CStr(genmSokudenFl.Denpyou) & "," & CStr(genmSokudenFl.Sokuden) & " 以外の値が指定されています" & "     " & "値 = " & wrkSrc
+                            PO_ErrMsg = "即時発行区分" & " (" & CStr(idx + 1) & "列目) に " & CStr(genmSokudenFl.Kinou) & "," & CStr(genmSokudenFl.Sokuden) & " 以外の値が指定されています" & "     " & "値 = " & wrkSrc
                             Exit Try
                         End If
                         PO_Struct.SOKUDEN_FL = CType(CInt(wrkSrc), genmSokudenFl)
 
                     Case MyId.SIRSK_SYUBETU
                         '仕入先種別
-                        If wrkSrc <> CStr(genmSirskSyubetu.Tuujyou) And
+                        If wrkSrc <> CStr(genmSirskSyubetu.Common) And
                             wrkSrc <> CStr(genmSirskSyubetu.Jisya) Then
-                            PO_ErrMsg = "仕入先種別" & " (" & CStr(idx + 1) & "列目) に " & CStr(genmSirskSyubetu.Tuujyou) & "," & CStr(genmSirskSyubetu.Jisya) & " 以外の値が指定されています" & "     " & "値 = " & wrkSrc
+                            PO_ErrMsg = "仕入先種別" & " (" & CStr(idx + 1) & "列目) に " & CStr(genmSirskSyubetu.Common) & "," & CStr(genmSirskSyubetu.Jisya) & " 以外の値が指定されています" & "     " & "値 = " & wrkSrc
                             Exit Try
                         End If
                         PO_Struct.SIRSK_SYUBETU = CType(CInt(wrkSrc), genmSirskSyubetu)
@@ -1206,12 +1206,12 @@ Module MDL_F01_Sirsk
 
                     Case MyId.KNG_HSU_FL
                         '端数区分
-                        If wrkSrc <> CStr(genmKngHsuFl.Kirisute) And
-                            wrkSrc <> CStr(genmKngHsuFl.Kiriage) And
-                            wrkSrc <> CStr(genmKngHsuFl.Nisya5nyu) And
-                            wrkSrc <> CStr(genmKngHsuFl.NijyuKiriage) And
-                            wrkSrc <> CStr(genmKngHsuFl.Nijyu5nyu) Then
-                            PO_ErrMsg = "金額端数区分" & " (" & CStr(idx + 1) & "列目) に " & CStr(genmKngHsuFl.Kirisute) & "," & CStr(genmKngHsuFl.Kiriage) & "," & CStr(genmKngHsuFl.Nisya5nyu) & "," & CStr(genmKngHsuFl.NijyuKiriage) & "," & CStr(genmKngHsuFl.Nijyu5nyu) & " 以外の値が指定されています" & "     " & "値 = " & wrkSrc
+                        If wrkSrc <> CStr(genmKngHsuFl.Down) And
+                            wrkSrc <> CStr(genmKngHsuFl.Up) And
+                            wrkSrc <> CStr(genmKngHsuFl.UpDown) And
+                            wrkSrc <> CStr(genmKngHsuFl.Up_2dan) And
+                            wrkSrc <> CStr(genmKngHsuFl.UpDown_2dan) Then
+                            PO_ErrMsg = "金額端数区分" & " (" & CStr(idx + 1) & "列目) に " & CStr(genmKngHsuFl.Down) & "," & CStr(genmKngHsuFl.Up) & "," & CStr(genmKngHsuFl.UpDown) & "," & CStr(genmKngHsuFl.Up_2dan) & "," & CStr(genmKngHsuFl.UpDown_2dan) & " 以外の値が指定されています" & "     " & "値 = " & wrkSrc
                             Exit Try
                         End If
                         PO_Struct.KNG_HSU_FL = CType(CInt(wrkSrc), genmKngHsuFl)
@@ -1306,11 +1306,11 @@ Module MDL_F01_Sirsk
 
                     Case MyId.TKA_SYURUI
                         '単価種類
-                        If wrkSrc <> CStr(genmSirskTkaSyurui.Uri) And
-                            wrkSrc <> CStr(genmSirskTkaSyurui.ShireSyouhin) And
-                            wrkSrc <> CStr(genmSirskTkaSyurui.Genka) And
-                            wrkSrc <> CStr(genmSirskTkaSyurui.Saisyushiire) Then
-                            PO_ErrMsg = "単価種類" & " (" & CStr(idx + 1) & "列目) に " & CStr(genmSirskTkaSyurui.Uri) & "," & CStr(genmSirskTkaSyurui.ShireSyouhin) & "," & CStr(genmSirskTkaSyurui.Genka) & "," & CStr(genmSirskTkaSyurui.Saisyushiire) & " 以外の値が指定されています" & "     " & "値 = " & wrkSrc
+                        If wrkSrc <> CStr(genmSirskTkaSyurui.HyojunUri) And
+                            wrkSrc <> CStr(genmSirskTkaSyurui.HyojunSir) And
+                            wrkSrc <> CStr(genmSirskTkaSyurui.HyojunGenka) And
+                            wrkSrc <> CStr(genmSirskTkaSyurui.SaisyuSirTka) Then
+                            PO_ErrMsg = "単価種類" & " (" & CStr(idx + 1) & "列目) に " & CStr(genmSirskTkaSyurui.HyojunUri) & "," & CStr(genmSirskTkaSyurui.HyojunSir) & "," & CStr(genmSirskTkaSyurui.HyojunGenka) & "," & CStr(genmSirskTkaSyurui.SaisyuSirTka) & " 以外の値が指定されています" & "     " & "値 = " & wrkSrc
                             Exit Try
                         End If
                         PO_Struct.TKA_SYURUI = CType(CInt(wrkSrc), genmSirskTkaSyurui)
@@ -1333,21 +1333,21 @@ Module MDL_F01_Sirsk
 
                     Case MyId.TAX_PROC_FL
                         '税処理区分
-                        If wrkSrc <> CStr(genmTaxProcFl.SiharaiSotoZei) And
-                            wrkSrc <> CStr(genmTaxProcFl.DenpyouSotoZei) And
-                            wrkSrc <> CStr(genmTaxProcFl.DenpyouUtiZei) And
-                            wrkSrc <> CStr(genmTaxProcFl.ZeinasiKeisan) Then
-                            PO_ErrMsg = "税処理区分" & " (" & CStr(idx + 1) & "列目) に " & CStr(genmTaxProcFl.SiharaiSotoZei) & "," & CStr(genmTaxProcFl.DenpyouSotoZei) & "," & CStr(genmTaxProcFl.DenpyouUtiZei) & "," & CStr(genmTaxProcFl.ZeinasiKeisan) & " 以外の値が指定されています" & "     " & "値 = " & wrkSrc
+                        If wrkSrc <> CStr(genmTaxProcFl.SeiqSoto) And
+                            wrkSrc <> CStr(genmTaxProcFl.DenSoto) And
+                            wrkSrc <> CStr(genmTaxProcFl.DenUti) And
+                            wrkSrc <> CStr(genmTaxProcFl.Nasi) Then
+                            PO_ErrMsg = "税処理区分" & " (" & CStr(idx + 1) & "列目) に " & CStr(genmTaxProcFl.SeiqSoto) & "," & CStr(genmTaxProcFl.DenSoto) & "," & CStr(genmTaxProcFl.DenUti) & "," & CStr(genmTaxProcFl.Nasi) & " 以外の値が指定されています" & "     " & "値 = " & wrkSrc
                             Exit Try
                         End If
                         PO_Struct.TAX_PROC_FL = CType(CInt(wrkSrc), genmTaxProcFl)
 
                     Case MyId.TAX_HSU_FL
                         '税端数区分
-                        If wrkSrc <> CStr(genmTaxHsuFl.Kirisute) And
-                            wrkSrc <> CStr(genmTaxHsuFl.Kiriage) And
-                            wrkSrc <> CStr(genmTaxHsuFl.Nisya5nyu) Then
-                            PO_ErrMsg = "税端数区分" & " (" & CStr(idx + 1) & "列目) に " & CStr(genmTaxHsuFl.Kirisute) & "," & CStr(genmTaxHsuFl.Kiriage) & "," & CStr(genmTaxHsuFl.Nisya5nyu) & " 以外の値が指定されています" & "     " & "値 = " & wrkSrc
+                        If wrkSrc <> CStr(genmTaxHsuFl.Down) And
+                            wrkSrc <> CStr(genmTaxHsuFl.Up) And
+                            wrkSrc <> CStr(genmTaxHsuFl.UpDown) Then
+                            PO_ErrMsg = "税端数区分" & " (" & CStr(idx + 1) & "列目) に " & CStr(genmTaxHsuFl.Down) & "," & CStr(genmTaxHsuFl.Up) & "," & CStr(genmTaxHsuFl.UpDown) & " 以外の値が指定されています" & "     " & "値 = " & wrkSrc
                             Exit Try
                         End If
                         PO_Struct.TAX_HSU_FL = CType(CInt(wrkSrc), genmTaxHsuFl)
@@ -1406,18 +1406,18 @@ Module MDL_F01_Sirsk
 
                     Case MyId.SIYO_KBN
                         '使用区分
-                        If wrkSrc <> CStr(genmSiyoKbn.Sinai) And
-                            wrkSrc <> CStr(genmSiyoKbn.Siyou) Then
-                            PO_ErrMsg = "使用区分" & " (" & CStr(idx + 1) & "列目) に " & CStr(genmSiyoKbn.Sinai) & "," & CStr(genmSiyoKbn.Siyou) & " 以外の値が指定されています"
+                        If wrkSrc <> CStr(genmSiyoKbn.SiyoOff) And
+                            wrkSrc <> CStr(genmSiyoKbn.SiyoOn) Then
+                            PO_ErrMsg = "使用区分" & " (" & CStr(idx + 1) & "列目) に " & CStr(genmSiyoKbn.SiyoOff) & "," & CStr(genmSiyoKbn.SiyoOn) & " 以外の値が指定されています"
                             Exit Try
                         End If
                         PO_Struct.SIYO_KBN = CType(CInt(wrkSrc), genmSiyoKbn)
 
                     Case MyId.FB_FL
                         'FB作成区分
-                        If wrkSrc <> CStr(genmFbFl.Tusoutin) And
-                            wrkSrc <> CStr(genmFbFl.Zenginkyou) Then
-                            PO_ErrMsg = "FB作成区分" & " (" & CStr(idx + 1) & "列目) に " & CStr(genmFbFl.Tusoutin) & "," & CStr(genmFbFl.Zenginkyou) & " 以外の値が指定されています" & "     " & "値 = " & wrkSrc
+                        If wrkSrc <> CStr(genmFbFl.Sinai) And
+                            wrkSrc <> CStr(genmFbFl.Suru) Then
+                            PO_ErrMsg = "FB作成区分" & " (" & CStr(idx + 1) & "列目) に " & CStr(genmFbFl.Sinai) & "," & CStr(genmFbFl.Suru) & " 以外の値が指定されています" & "     " & "値 = " & wrkSrc
                             Exit Try
                         End If
                         PO_Struct.FB_FL = CType(CInt(wrkSrc), genmFbFl)
@@ -1498,8 +1498,8 @@ Module MDL_F01_Sirsk
                     Case MyId.FB_KOZA_SYU
                         'FB口座種別
                         If wrkSrc <> CStr(genmKozaSyu.Toza) And
-                            wrkSrc <> CStr(genmKozaSyu.Huturyu) Then
-                            PO_ErrMsg = "FB口座種別" & " (" & CStr(idx + 1) & "列目) に " & CStr(genmKozaSyu.Toza) & "," & CStr(genmKozaSyu.Huturyu) & " 以外の値が指定されています" & "     " & "値 = " & wrkSrc
+                            wrkSrc <> CStr(genmKozaSyu.Futu) Then
+                            PO_ErrMsg = "FB口座種別" & " (" & CStr(idx + 1) & "列目) に " & CStr(genmKozaSyu.Toza) & "," & CStr(genmKozaSyu.Futu) & " 以外の値が指定されています" & "     " & "値 = " & wrkSrc
                             Exit Try
                         End If
                         PO_Struct.FB_KOZA_SYU = CType(CInt(wrkSrc), genmKozaSyu)
@@ -1518,10 +1518,10 @@ Module MDL_F01_Sirsk
                         If wrkSrc <> "" Then
                             ' Unlike the other enum-coded fields, a blank value is allowed here
                             ' and becomes Tako.
-                            If wrkSrc <> CStr(genmFbTakoFl.DoukouDouten) And
-                                wrkSrc <> CStr(genmFbTakoFl.DoukouTaten) And
+                            If wrkSrc <> CStr(genmFbTakoFl.DokoDoten) And
+                                wrkSrc <> CStr(genmFbTakoFl.DokoTaten) And
                                 wrkSrc <> CStr(genmFbTakoFl.Tako) Then
-                                PO_ErrMsg = "自社口座との関係" & " (" & CStr(idx + 1) & "列目) に " & CStr(genmFbTakoFl.DoukouDouten) & "," & CStr(genmFbTakoFl.DoukouTaten) & "," & CStr(genmFbTakoFl.Tako) & " 以外の値が指定されています" & "     " & "値 = " & wrkSrc
+                                PO_ErrMsg = "自社口座との関係" & " (" & CStr(idx + 1) & "列目) に " & CStr(genmFbTakoFl.DokoDoten) & "," & CStr(genmFbTakoFl.DokoTaten) & "," & CStr(genmFbTakoFl.Tako) & " 以外の値が指定されています" & "     " & "値 = " & wrkSrc
                                 Exit Try
                             End If
                         Else
@@ -1532,9 +1532,9 @@ Module MDL_F01_Sirsk
 
                     Case MyId.FB_TESURYO_FL
                         'FB手数料計算区分
-                        If wrkSrc <> CStr(genmFbTesuryoFl.Zidou) And
+                        If wrkSrc <> CStr(genmFbTesuryoFl.Jido) And
                             wrkSrc <> CStr(genmFbTesuryoFl.Kotei) Then
-                            PO_ErrMsg = "FB手数料計算区分" & " (" & CStr(idx + 1) & "列目) に " & CStr(genmFbTesuryoFl.Zidou) & "," & CStr(genmFbTesuryoFl.Kotei) & " 以外の値が指定されています" & "     " & "値 = " & wrkSrc
+                            PO_ErrMsg = "FB手数料計算区分" & " (" & CStr(idx + 1) & "列目) に " & CStr(genmFbTesuryoFl.Jido) & "," & CStr(genmFbTesuryoFl.Kotei) & " 以外の値が指定されています" & "     " & "値 = " & wrkSrc
                             Exit Try
                         End If
                         PO_Struct.FB_TESURYO_FL = CType(CInt(wrkSrc), genmFbTesuryoFl)
@@ -1557,9 +1557,9 @@ Module MDL_F01_Sirsk
 
                     Case MyId.FB_FURI_HOU_FL
                         'FB振込方法
-                        If wrkSrc <> CStr(genmFbFuriHouFl.Dentin) And
+                        If wrkSrc <> CStr(genmFbFuriHouFl.Densin) And
                             wrkSrc <> CStr(genmFbFuriHouFl.Bunsyo) Then
-                            PO_ErrMsg = "FB振込方法" & " (" & CStr(idx + 1) & "列目) に " & CStr(genmFbFuriHouFl.Dentin) & "," & CStr(genmFbFuriHouFl.Bunsyo) & " 以外の値が指定されています" & "     " & "値 = " & wrkSrc
+                            PO_ErrMsg = "FB振込方法" & " (" & CStr(idx + 1) & "列目) に " & CStr(genmFbFuriHouFl.Densin) & "," & CStr(genmFbFuriHouFl.Bunsyo) & " 以外の値が指定されています" & "     " & "値 = " & wrkSrc
                             Exit Try
                         End If
                         PO_Struct.FB_FURI_HOU_FL = CType(CInt(wrkSrc), genmFbFuriHouFl)
@@ -1599,7 +1599,7 @@ Module MDL_F01_Sirsk
             End If
 
 
-            CheckDataLine = ComConst.RTN_OK
+            CheckDataLine = Com01Def.C_OK
 
         Catch ex As Exception
 
@@ -1642,7 +1642,7 @@ Module MDL_F01_Sirsk
                 m_updCnt += 1
             End If
 
-            Kousin = ComConst.RTN_OK
+            Kousin = Com01Def.C_OK
 
 
         Catch ex As Exception
@@ -1774,7 +1774,7 @@ Module MDL_F01_Sirsk
                         '締切
                         newItem.Text = "締切形式"
                         newItem.ToolTipText = newItem.ToolTipText & vbCrLf & "数字を指定"
-                        newItem.ToolTipText = newItem.ToolTipText & vbCrLf & CStr(genmSimeType.Month) & ":" & "月締め" & "　" & CStr(genmSimeType.Week) & ":" & "週締め" & "　" & CStr(genmSimeType.Tudo) & ":" & "都度支払"
+                        newItem.ToolTipText = newItem.ToolTipText & vbCrLf & CStr(genmSimeType.Tuki) & ":" & "月締め" & "　" & CStr(genmSimeType.Syu) & ":" & "週締め" & "　" & CStr(genmSimeType.Tudo) & ":" & "都度支払"
                     Case MyId.KAISYU_CD_TUDO
                         '決済方法コード
                         newItem.Text = "決済方法都度請求用"
@@ -1810,12 +1810,12 @@ Module MDL_F01_Sirsk
                         '現掛区分
                         newItem.Text = "現掛区分"
                         newItem.ToolTipText = newItem.ToolTipText & vbCrLf & "数字を指定"
-                        newItem.ToolTipText = newItem.ToolTipText & vbCrLf & CStr(genmGenKakeFl.Kake) & ":" & "掛仕入" & "　" & CStr(genmGenKakeFl.Genkin) & ":" & "現金仕入" & "　" & CStr(genmGenKakeFl.Maebarai) & ":" & "前払仕入"
+                        newItem.ToolTipText = newItem.ToolTipText & vbCrLf & CStr(genmGenKakeFl.Kake) & ":" & "掛仕入" & "　" & CStr(genmGenKakeFl.Cash) & ":" & "現金仕入" & "　" & CStr(genmGenKakeFl.None) & ":" & "前払仕入"
                     Case MyId.TESUURYO_FL
                         '手数料負担区分
                         newItem.Text = "手数料負担区分"
                         newItem.ToolTipText = newItem.ToolTipText & vbCrLf & "数字を指定"
-                        newItem.ToolTipText = newItem.ToolTipText & vbCrLf & CStr(genmTesuuryoFl.Toho) & ":" & "当方" & "　" & CStr(genmTesuuryoFl.Sihsk) & ":" & "先方"
+                        newItem.ToolTipText = newItem.ToolTipText & vbCrLf & CStr(genmTesuuryoFl.Touhou) & ":" & "当方" & "　" & CStr(genmTesuuryoFl.Senpou) & ":" & "先方"
                     Case MyId.TEGATA_SITE
                         '手形サイト
                         newItem.Text = "手形サイト"
@@ -1825,22 +1825,22 @@ Module MDL_F01_Sirsk
                         '加工指示書種類
                         newItem.Text = "加工指示書種類"
                         newItem.ToolTipText = newItem.ToolTipText & vbCrLf & "数値を指定"
-                        newItem.ToolTipText = newItem.ToolTipText & vbCrLf & CStr(genmKakouPrnFl.Bunrui) & ":" & "不要" & "　" & CStr(genmKakouPrnFl.Hutsu) & ":" & "標準"
+                        newItem.ToolTipText = newItem.ToolTipText & vbCrLf & CStr(genmKakouPrnFl.Nasi) & ":" & "不要" & "　" & CStr(genmKakouPrnFl.Common) & ":" & "標準"
                     Case MyId.CHU_PRN_FL
                         '注文書区分
                         newItem.Text = "注文書種類"
                         newItem.ToolTipText = newItem.ToolTipText & vbCrLf & "数字を指定"
-                        newItem.ToolTipText = newItem.ToolTipText & vbCrLf & CStr(genmChuPrnFL.Bunrui) & ":" & "不要" & "　" & CStr(genmChuPrnFL.Hutsu) & ":" & "標準"
+                        newItem.ToolTipText = newItem.ToolTipText & vbCrLf & CStr(genmChuPrnFL.Nasi) & ":" & "不要" & "　" & CStr(genmChuPrnFL.Common) & ":" & "標準"
                     Case MyId.SOKUDEN_FL
                         '即時発行区分
                         newItem.Text = "即時発行区分"
                         newItem.ToolTipText = newItem.ToolTipText & vbCrLf & "数字を指定"
-                        newItem.ToolTipText = newItem.ToolTipText & vbCrLf & CStr(genmSokudenFl.Denpyou) & ":" & "伝票機能による" & "　" & CStr(genmSokudenFl.Sokuden) & ":" & "即伝発行"
+                        newItem.ToolTipText = newItem.ToolTipText & vbCrLf & CStr(genmSokudenFl.Kinou) & ":" & "伝票機能による" & "　" & CStr(genmSokudenFl.Sokuden) & ":" & "即伝発行"
                     Case MyId.SIRSK_SYUBETU
                         '仕入先種別
                         newItem.Text = "仕入先種別"
                         newItem.ToolTipText = newItem.ToolTipText & vbCrLf & "数字を指定"
-                        newItem.ToolTipText = newItem.ToolTipText & vbCrLf & CStr(genmSirskSyubetu.Tuujyou) & ":" & "通常仕入先" & "　" & CStr(genmSirskSyubetu.Jisya) & ":" & "自社"
+                        newItem.ToolTipText = newItem.ToolTipText & vbCrLf & CStr(genmSirskSyubetu.Common) & ":" & "通常仕入先" & "　" & CStr(genmSirskSyubetu.Jisya) & ":" & "自社"
                     ' Relies on SIRSK_KBN1 to SIRSK_KBN5 being consecutive in MyId: SIRSK_KBN3
                     ' gives 2 + 1 = 3.
                     Case MyId.SIRSK_KBN1 To MyId.SIRSK_KBN5
@@ -1851,8 +1851,8 @@ Module MDL_F01_Sirsk
                         '端数区分
                         newItem.Text = "金額端数区分"
                         newItem.ToolTipText = newItem.ToolTipText & vbCrLf & "数字を指定"
-                        newItem.ToolTipText = newItem.ToolTipText & vbCrLf & " " & CStr(genmKngHsuFl.Kirisute) & ":" & "切捨" & " " & CStr(genmKngHsuFl.Kiriage) & ":" & "切上" & " " & CStr(genmKngHsuFl.Nisya5nyu) & ":" & "四捨五入"
-                        newItem.ToolTipText = newItem.ToolTipText & vbCrLf & " " & "[2段階丸め計算]" & " " & CStr(genmKngHsuFl.NijyuKiriage) & ":" & "切上" & " " & CStr(genmKngHsuFl.Nijyu5nyu) & ":" & "四捨五入"
+                        newItem.ToolTipText = newItem.ToolTipText & vbCrLf & " " & CStr(genmKngHsuFl.Down) & ":" & "切捨" & " " & CStr(genmKngHsuFl.Up) & ":" & "切上" & " " & CStr(genmKngHsuFl.UpDown) & ":" & "四捨五入"
+                        newItem.ToolTipText = newItem.ToolTipText & vbCrLf & " " & "[2段階丸め計算]" & " " & CStr(genmKngHsuFl.Up_2dan) & ":" & "切上" & " " & CStr(genmKngHsuFl.UpDown_2dan) & ":" & "四捨五入"
                     Case MyId.JIGYOU_CD
                         '事業所コード
                         newItem.Text = "事業所コード"
@@ -1873,7 +1873,7 @@ Module MDL_F01_Sirsk
                         '単価種類
                         newItem.Text = "単価種類"
                         newItem.ToolTipText = newItem.ToolTipText & vbCrLf & "数字を指定"
-                        newItem.ToolTipText = newItem.ToolTipText & vbCrLf & CStr(genmSirskTkaSyurui.Uri) & ":" & "標準売上単価" & "　" & CStr(genmSirskTkaSyurui.ShireSyouhin) & ":" & "標準仕入単価" & "　" & CStr(genmSirskTkaSyurui.Genka) & ":" & "標準原価単価" & "　" & CStr(genmSirskTkaSyurui.Saisyushiire) & ":" & "最終仕入単価"
+                        newItem.ToolTipText = newItem.ToolTipText & vbCrLf & CStr(genmSirskTkaSyurui.HyojunUri) & ":" & "標準売上単価" & "　" & CStr(genmSirskTkaSyurui.HyojunSir) & ":" & "標準仕入単価" & "　" & CStr(genmSirskTkaSyurui.HyojunGenka) & ":" & "標準原価単価" & "　" & CStr(genmSirskTkaSyurui.SaisyuSirTka) & ":" & "最終仕入単価"
                     Case MyId.TKA_KAKE_RATE
                         '単価掛率
                         newItem.Text = "単価掛率"
@@ -1883,12 +1883,12 @@ Module MDL_F01_Sirsk
                         '税処理区分
                         newItem.Text = "税処理区分"
                         newItem.ToolTipText = newItem.ToolTipText & vbCrLf & "数値を指定"
-                        newItem.ToolTipText = newItem.ToolTipText & vbCrLf & CStr(genmTaxProcFl.SiharaiSotoZei) & ":" & "支払時外税" & "　" & CStr(genmTaxProcFl.DenpyouSotoZei) & ":" & "伝票毎外税" & "　" & CStr(genmTaxProcFl.DenpyouUtiZei) & ":" & "伝票毎内税" & "　" & CStr(genmTaxProcFl.ZeinasiKeisan) & ":" & "税計算なし"
+                        newItem.ToolTipText = newItem.ToolTipText & vbCrLf & CStr(genmTaxProcFl.SeiqSoto) & ":" & "支払時外税" & "　" & CStr(genmTaxProcFl.DenSoto) & ":" & "伝票毎外税" & "　" & CStr(genmTaxProcFl.DenUti) & ":" & "伝票毎内税" & "　" & CStr(genmTaxProcFl.Nasi) & ":" & "税計算なし"
                     Case MyId.TAX_HSU_FL
                         '税端数区分
                         newItem.Text = "税端数区分"
                         newItem.ToolTipText = newItem.ToolTipText & vbCrLf & "数字を指定"
-                        newItem.ToolTipText = newItem.ToolTipText & vbCrLf & CStr(genmTaxHsuFl.Kirisute) & ":" & "切捨" & " " & CStr(genmTaxHsuFl.Kiriage) & ":" & "切上" & " " & CStr(genmTaxHsuFl.Nisya5nyu) & ":" & "四捨五入"
+                        newItem.ToolTipText = newItem.ToolTipText & vbCrLf & CStr(genmTaxHsuFl.Down) & ":" & "切捨" & " " & CStr(genmTaxHsuFl.Up) & ":" & "切上" & " " & CStr(genmTaxHsuFl.UpDown) & ":" & "四捨五入"
                     Case MyId.KOZA_CD
                         '口座コード
                         newItem.Text = "口座コード"
@@ -1913,13 +1913,13 @@ Module MDL_F01_Sirsk
                         '使用区分
                         newItem.Text = "使用区分"
                         newItem.ToolTipText = newItem.ToolTipText & vbCrLf & "数字を指定"
-                        newItem.ToolTipText = newItem.ToolTipText & vbCrLf & CStr(genmSiyoKbn.Sinai) & ":" & "使用しない" & "　" & CStr(genmSiyoKbn.Siyou) & ":" & "使用する"
+                        newItem.ToolTipText = newItem.ToolTipText & vbCrLf & CStr(genmSiyoKbn.SiyoOff) & ":" & "使用しない" & "　" & CStr(genmSiyoKbn.SiyoOn) & ":" & "使用する"
                     Case MyId.FB_FL
                         'FB作成区分
                         If gunyMIHARAI_OPTION = genmMiharaiOption.Ari Then
                             newItem.Text = "FB作成区分"
                             newItem.ToolTipText = newItem.ToolTipText & vbCrLf & "数字を指定"
-                            newItem.ToolTipText = newItem.ToolTipText & vbCrLf & CStr(genmFbFl.Tusoutin) & ":" & "作成しない" & "　" & CStr(genmFbFl.Zenginkyou) & ":" & "作成する"
+                            newItem.ToolTipText = newItem.ToolTipText & vbCrLf & CStr(genmFbFl.Sinai) & ":" & "作成しない" & "　" & CStr(genmFbFl.Suru) & ":" & "作成する"
                         Else
                             Continue For
                         End If
@@ -1989,7 +1989,7 @@ Module MDL_F01_Sirsk
                         If gunyMIHARAI_OPTION = genmMiharaiOption.Ari Then
                             newItem.Text = "FB口座種別"
                             newItem.ToolTipText = newItem.ToolTipText & vbCrLf & "数字を指定"
-                            newItem.ToolTipText = newItem.ToolTipText & vbCrLf & CStr(genmKozaSyu.Toza) & ":" & "当座" & "  " & CStr(genmKozaSyu.Huturyu) & ":" & "普通"
+                            newItem.ToolTipText = newItem.ToolTipText & vbCrLf & CStr(genmKozaSyu.Toza) & ":" & "当座" & "  " & CStr(genmKozaSyu.Futu) & ":" & "普通"
                         Else
                             Continue For
                         End If
@@ -2007,7 +2007,7 @@ Module MDL_F01_Sirsk
                         If gunyMIHARAI_OPTION = genmMiharaiOption.Ari Then
                             newItem.Text = "自社口座との関係"
                             newItem.ToolTipText = newItem.ToolTipText & vbCrLf & "数字を指定"
-                            newItem.ToolTipText = newItem.ToolTipText & vbCrLf & CStr(genmFbTakoFl.DoukouDouten) & ":" & "同行同店" & "、" & CStr(genmFbTakoFl.DoukouTaten) & ":" & "同行他店" & "、" & CStr(genmFbTakoFl.Tako) & ":" & "他行"
+                            newItem.ToolTipText = newItem.ToolTipText & vbCrLf & CStr(genmFbTakoFl.DokoDoten) & ":" & "同行同店" & "、" & CStr(genmFbTakoFl.DokoTaten) & ":" & "同行他店" & "、" & CStr(genmFbTakoFl.Tako) & ":" & "他行"
                             newItem.ToolTipText = newItem.ToolTipText & vbCrLf & "支払手数料の算出に利用されます。"
                         Else
                             Continue For
@@ -2017,7 +2017,7 @@ Module MDL_F01_Sirsk
                         If gunyMIHARAI_OPTION = genmMiharaiOption.Ari Then
                             newItem.Text = "FB手数料計算区分"
                             newItem.ToolTipText = newItem.ToolTipText & vbCrLf & "数字を指定"
-                            newItem.ToolTipText = newItem.ToolTipText & vbCrLf & CStr(genmFbTesuryoFl.Zidou) & ":" & "自動" & "、" & CStr(genmFbTesuryoFl.Kotei) & ":" & "固定"
+                            newItem.ToolTipText = newItem.ToolTipText & vbCrLf & CStr(genmFbTesuryoFl.Jido) & ":" & "自動" & "、" & CStr(genmFbTesuryoFl.Kotei) & ":" & "固定"
                             newItem.ToolTipText = newItem.ToolTipText & vbCrLf & "手数料負担が「1:先方」の場合のみ設定できます。"
                             newItem.ToolTipText = newItem.ToolTipText & vbCrLf & "「0:当方」の場合にFB手数料計算区分を設定しても無効です（自動になります）"
                         Else
@@ -2039,7 +2039,7 @@ Module MDL_F01_Sirsk
                         If gunyMIHARAI_OPTION = genmMiharaiOption.Ari Then
                             newItem.Text = "FB振込方法"
                             newItem.ToolTipText = newItem.ToolTipText & vbCrLf & "数字を指定"
-                            newItem.ToolTipText = newItem.ToolTipText & vbCrLf & CStr(genmFbFuriHouFl.Dentin) & ":" & "電信" & "、" & CStr(genmFbFuriHouFl.Bunsyo) & ":" & "文書"
+                            newItem.ToolTipText = newItem.ToolTipText & vbCrLf & CStr(genmFbFuriHouFl.Densin) & ":" & "電信" & "、" & CStr(genmFbFuriHouFl.Bunsyo) & ":" & "文書"
                         Else
                             Continue For
                         End If

@@ -95,7 +95,7 @@ Module MDL_F01_SurTnk
             m_frmSyori.SetBarValue(ArrReadData.Length, 0, 0)
 
             'トランザクション開始
-            If gcnnMain.BeginTrans() <> CollabConnect.ResultCode.Success Then
+            If gcnnMain.BeginTrans() <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Function
             End If

@@ -846,12 +846,12 @@ Module MDL_F01_Toksk
                     ' value. A blank value fails, and so does a zero-padded one such as "01". CInt
                     ' runs only after a match, so it cannot throw here.
                     Case CInt(MyId.SIME_TYPE)
-                        If strData <> CStr(FKDef.genmSimeType.Getu) And
-                           strData <> CStr(FKDef.genmSimeType.Syuu) And
+                        If strData <> CStr(FKDef.genmSimeType.Tuki) And
+                           strData <> CStr(FKDef.genmSimeType.Syu) And
                            strData <> CStr(FKDef.genmSimeType.Tudo) Then
                             PO_ErrMsg = "締切形式 (" & CStr(i + 1) & "列目) に " &
-                                        CStr(FKDef.genmSimeType.Getu) & "," &
-                                        CStr(FKDef.genmSimeType.Syuu) & "," &
+                                        CStr(FKDef.genmSimeType.Tuki) & "," &
+                                        CStr(FKDef.genmSimeType.Syu) & "," &
                                         CStr(FKDef.genmSimeType.Tudo) & " 以外の値が指定されています" &
                                         "     値 = " & strData
                             Exit Function
@@ -1080,22 +1080,22 @@ Module MDL_F01_Toksk
 
                     Case CInt(MyId.GENKAKE_FL)
                         sbjt = "現掛区分 (" & CStr(i + 1) & "列目) "
-                        If strData <> CStr(FKDef.genmGenKakeFl.Kakeuriage) And
-                           strData <> CStr(FKDef.genmGenKakeFl.Genkingenriage) Then
+                        If strData <> CStr(FKDef.genmGenKakeFl.Kake) And
+                           strData <> CStr(FKDef.genmGenKakeFl.Cash) Then
                             PO_ErrMsg = sbjt & "に " &
-                                        CStr(FKDef.genmGenKakeFl.Kakeuriage) & "," &
-                                        CStr(FKDef.genmGenKakeFl.Genkingenriage) & " 以外の値が指定されています" & _
+                                        CStr(FKDef.genmGenKakeFl.Kake) & "," &
+                                        CStr(FKDef.genmGenKakeFl.Cash) & " 以外の値が指定されています" & _
                                         "     値 = " & strData
                             Exit Function
                         End If
                         PO_Struct.GENKAKE_FL = CInt(strData)
 
                     Case CInt(MyId.TESUURYO_FL)
-                        If strData <> CStr(FKDef.genmTesuuryoFl.Tohou) And
-                           strData <> CStr(FKDef.genmTesuuryoFl.Sakata) Then
+                        If strData <> CStr(FKDef.genmTesuuryoFl.Touhou) And
+                           strData <> CStr(FKDef.genmTesuuryoFl.Senpou) Then
                             PO_ErrMsg = "手数料負担区分 (" & CStr(i + 1) & "列目) に " &
-                                        CStr(FKDef.genmTesuuryoFl.Tohou) & "," &
-                                        CStr(FKDef.genmTesuuryoFl.Sakata) & " 以外の値が指定されています" & _
+                                        CStr(FKDef.genmTesuuryoFl.Touhou) & "," &
+                                        CStr(FKDef.genmTesuuryoFl.Senpou) & " 以外の値が指定されています" & _
                                         "     値 = " & strData
                             Exit Function
                         End If
@@ -1119,21 +1119,21 @@ Module MDL_F01_Toksk
                         PO_Struct.TEGATA_SITE = CInt(strData)
 
                     Case CInt(MyId.NHN_PRN_FL)
-                        If strData <> CStr(FKDef.genmNhnPrnFl.Hutuyou) And
-                           strData <> CStr(FKDef.genmNhnPrnFl.Hyoujyun) Then
+                        If strData <> CStr(FKDef.genmNhnPrnFl.Nasi) And
+                           strData <> CStr(FKDef.genmNhnPrnFl.Common) Then
                             PO_ErrMsg = "納品書種類 (" & CStr(i + 1) & "列目) に " &
-                                        CStr(FKDef.genmNhnPrnFl.Hutuyou) & "," &
-                                        CStr(FKDef.genmNhnPrnFl.Hyoujyun) & " 以外の値が指定されています" & _
+                                        CStr(FKDef.genmNhnPrnFl.Nasi) & "," &
+                                        CStr(FKDef.genmNhnPrnFl.Common) & " 以外の値が指定されています" & _
                                         "     値 = " & strData
                             Exit Function
                         End If
                         PO_Struct.NHN_PRN_FL = CInt(strData)
 
                     Case CInt(MyId.SOKUDEN_FL)
-                        If strData <> CStr(FKDef.genmSokudenFl.Dennpyou) And
+                        If strData <> CStr(FKDef.genmSokudenFl.Kinou) And
                            strData <> CStr(FKDef.genmSokudenFl.Sokuden) Then
                             PO_ErrMsg = "即時発行区分 (" & CStr(i + 1) & "列目) に " &
-                                        CStr(FKDef.genmSokudenFl.Dennpyou) & "," &
+                                        CStr(FKDef.genmSokudenFl.Kinou) & "," &
                                         CStr(FKDef.genmSokudenFl.Sokuden) & " 以外の値が指定されています" & _
                                         "     値 = " & strData
                             Exit Function
@@ -1141,21 +1141,21 @@ Module MDL_F01_Toksk
                         PO_Struct.SOKUDEN_FL = CInt(strData)
 
                     Case CInt(MyId.SEK_PRN_FL)
-                        If strData <> CStr(FKDef.genmSekPrnFl.Hutuyou) And
-                           strData <> CStr(FKDef.genmSekPrnFl.Hyoujyun) Then
+                        If strData <> CStr(FKDef.genmSekPrnFl.Nasi) And
+                           strData <> CStr(FKDef.genmSekPrnFl.Common) Then
                             PO_ErrMsg = "請求書種類 (" & CStr(i + 1) & "列目) に " &
-                                        CStr(FKDef.genmSekPrnFl.Hutuyou) & "," &
-                                        CStr(FKDef.genmSekPrnFl.Hyoujyun) & " 以外の値が指定されています" & _
+                                        CStr(FKDef.genmSekPrnFl.Nasi) & "," &
+                                        CStr(FKDef.genmSekPrnFl.Common) & " 以外の値が指定されています" & _
                                         "     値 = " & strData
                             Exit Function
                         End If
                         PO_Struct.SEK_PRN_FL = CInt(strData)
 
                     Case CInt(MyId.TOKSK_SYUBETU)
-                        If strData <> CStr(FKDef.genmTokskSyubetu.Toksk_jyj) And
+                        If strData <> CStr(FKDef.genmTokskSyubetu.Common) And
                            strData <> CStr(FKDef.genmTokskSyubetu.Jisya) Then
                             PO_ErrMsg = "得意先種別 (" & CStr(i + 1) & "列目) に " &
-                                        CStr(FKDef.genmTokskSyubetu.Toksk_jyj) & "," &
+                                        CStr(FKDef.genmTokskSyubetu.Common) & "," &
                                         CStr(FKDef.genmTokskSyubetu.Jisya) & " 以外の値が指定されています" & _
                                         "     値 = " & strData
                             Exit Function
@@ -1243,18 +1243,18 @@ Module MDL_F01_Toksk
                         PO_Struct.TOKSK_KBN5 = strData
 
                     Case CInt(MyId.KNG_HSU_FL)
-                        If strData <> CStr(FKDef.genmKngHsuFl.Tusu_Round_a) And
-                           strData <> CStr(FKDef.genmKngHsuFl.Tusu_Round_ue) And
-                           strData <> CStr(FKDef.genmKngHsuFl.Tusu_Round_si) And
-                           strData <> CStr(FKDef.genmKngHsuFl.Nidankai_ue) And
-                           strData <> CStr(FKDef.genmKngHsuFl.Nidankai_si) Then
+                        If strData <> CStr(FKDef.genmKngHsuFl.Down) And
+                           strData <> CStr(FKDef.genmKngHsuFl.Up) And
+                           strData <> CStr(FKDef.genmKngHsuFl.UpDown) And
+                           strData <> CStr(FKDef.genmKngHsuFl.Up_2dan) And
+                           strData <> CStr(FKDef.genmKngHsuFl.UpDown_2dan) Then
 
                             PO_ErrMsg = "金額端数区分 (" & CStr(i + 1) & "列目) に " &
-                                        CStr(FKDef.genmKngHsuFl.Tusu_Round_a) & "," &
-                                        CStr(FKDef.genmKngHsuFl.Tusu_Round_ue) & "," &
-                                        CStr(FKDef.genmKngHsuFl.Tusu_Round_si) & "," &
-                                        CStr(FKDef.genmKngHsuFl.Nidankai_ue) & "," &
-                                        CStr(FKDef.genmKngHsuFl.Nidankai_si) & " 以外の値が指定されています" & _
+                                        CStr(FKDef.genmKngHsuFl.Down) & "," &
+                                        CStr(FKDef.genmKngHsuFl.Up) & "," &
+                                        CStr(FKDef.genmKngHsuFl.UpDown) & "," &
+                                        CStr(FKDef.genmKngHsuFl.Up_2dan) & "," &
+                                        CStr(FKDef.genmKngHsuFl.UpDown_2dan) & " 以外の値が指定されています" & _
                                         "     値 = " & strData
                             Exit Function
                         End If
@@ -1364,19 +1364,19 @@ Module MDL_F01_Toksk
                         PO_Struct.NYUKIN_GRP_KBN = strData
 
                     Case CInt(MyId.TKA_SYURUI)
-                        If strData <> CStr(FKDef.genmTokskTkaSyurui.Normal) And
-                           strData <> CStr(FKDef.genmTokskTkaSyurui.Uri_1) And
-                           strData <> CStr(FKDef.genmTokskTkaSyurui.Uri_2) And
-                           strData <> CStr(FKDef.genmTokskTkaSyurui.Uri_3) And
-                           strData <> CStr(FKDef.genmTokskTkaSyurui.Uri_4) And
-                           strData <> CStr(FKDef.genmTokskTkaSyurui.Last) Then
+                        If strData <> CStr(FKDef.genmTokskTkaSyurui.HyojunUri) And
+                           strData <> CStr(FKDef.genmTokskTkaSyurui.UriTka1) And
+                           strData <> CStr(FKDef.genmTokskTkaSyurui.UriTka2) And
+                           strData <> CStr(FKDef.genmTokskTkaSyurui.UriTka3) And
+                           strData <> CStr(FKDef.genmTokskTkaSyurui.UriTka4) And
+                           strData <> CStr(FKDef.genmTokskTkaSyurui.SaisyuUriTka) Then
                             PO_ErrMsg = "単価種類 (" & CStr(i + 1) & "列目) に " &
-                                        CStr(FKDef.genmTokskTkaSyurui.Normal) & "," &
-                                        CStr(FKDef.genmTokskTkaSyurui.Uri_1) & "," &
-                                        CStr(FKDef.genmTokskTkaSyurui.Uri_2) & "," &
-                                        CStr(FKDef.genmTokskTkaSyurui.Uri_3) & "," &
-                                        CStr(FKDef.genmTokskTkaSyurui.Uri_4) & "," &
-                                        CStr(FKDef.genmTokskTkaSyurui.Last) & " 以外の値が指定されています" &
+                                        CStr(FKDef.genmTokskTkaSyurui.HyojunUri) & "," &
+                                        CStr(FKDef.genmTokskTkaSyurui.UriTka1) & "," &
+                                        CStr(FKDef.genmTokskTkaSyurui.UriTka2) & "," &
+                                        CStr(FKDef.genmTokskTkaSyurui.UriTka3) & "," &
+                                        CStr(FKDef.genmTokskTkaSyurui.UriTka4) & "," &
+                                        CStr(FKDef.genmTokskTkaSyurui.SaisyuUriTka) & " 以外の値が指定されています" &
                                         "     値 = " & strData
                             Exit Function
                         End If
@@ -1399,15 +1399,15 @@ Module MDL_F01_Toksk
                         PO_Struct.TKA_KAKE_RATE = CInt(strData)
 
                     Case CInt(MyId.TAX_PROC_FL)
-                        If strData <> CStr(FKDef.genmTaxProcFl.Ikkatsu_Sotogawa) And
-                           strData <> CStr(FKDef.genmTaxProcFl.Denpyou_Sotogawa) And
-                           strData <> CStr(FKDef.genmTaxProcFl.Denpyou_Uchigawa) And
-                           strData <> CStr(FKDef.genmTaxProcFl.Keisan_Sit) Then
+                        If strData <> CStr(FKDef.genmTaxProcFl.SeiqSoto) And
+                           strData <> CStr(FKDef.genmTaxProcFl.DenSoto) And
+                           strData <> CStr(FKDef.genmTaxProcFl.DenUti) And
+                           strData <> CStr(FKDef.genmTaxProcFl.Nasi) Then
                             PO_ErrMsg = "税処理区分 (" & CStr(i + 1) & "列目) に " &
-                                        CStr(FKDef.genmTaxProcFl.Ikkatsu_Sotogawa) & "," &
-                                        CStr(FKDef.genmTaxProcFl.Denpyou_Sotogawa) & "," &
-                                        CStr(FKDef.genmTaxProcFl.Denpyou_Uchigawa) & "," &
-                                        CStr(FKDef.genmTaxProcFl.Keisan_Sit) & " 以外の値が指定されています" & _
+                                        CStr(FKDef.genmTaxProcFl.SeiqSoto) & "," &
+                                        CStr(FKDef.genmTaxProcFl.DenSoto) & "," &
+                                        CStr(FKDef.genmTaxProcFl.DenUti) & "," &
+                                        CStr(FKDef.genmTaxProcFl.Nasi) & " 以外の値が指定されています" & _
                                         "     値 = " & strData
                             Exit Function
                         End If
@@ -1415,13 +1415,13 @@ Module MDL_F01_Toksk
                         PO_Struct.TAX_PROC_FL = CInt(strData)
 
                     Case CInt(MyId.TAX_HSU_FL)
-                        If strData <> CStr(FKDef.genmTaxHsuFl.Tusu_Round_a) And
-                           strData <> CStr(FKDef.genmTaxHsuFl.Tusu_Round_ue) And
-                           strData <> CStr(FKDef.genmTaxHsuFl.Tusu_Round_si) Then
+                        If strData <> CStr(FKDef.genmTaxHsuFl.Down) And
+                           strData <> CStr(FKDef.genmTaxHsuFl.Up) And
+                           strData <> CStr(FKDef.genmTaxHsuFl.UpDown) Then
                             PO_ErrMsg = "税端数区分 (" & CStr(i + 1) & "列目) に " &
-                                        CStr(FKDef.genmTaxHsuFl.Tusu_Round_a) & "," &
-                                        CStr(FKDef.genmTaxHsuFl.Tusu_Round_ue) & "," &
-                                        CStr(FKDef.genmTaxHsuFl.Tusu_Round_si) & " 以外の値が指定されています" & _
+                                        CStr(FKDef.genmTaxHsuFl.Down) & "," &
+                                        CStr(FKDef.genmTaxHsuFl.Up) & "," &
+                                        CStr(FKDef.genmTaxHsuFl.UpDown) & " 以外の値が指定されています" & _
                                         "     値 = " & strData
                             Exit Function
                         End If
@@ -1559,10 +1559,10 @@ Module MDL_F01_Toksk
                         ' default for a new record or the stored value for an existing one.
                         If strData.Trim <> "" AndAlso
                            (strData <> CStr(FKDef.genmKozaSyu.Toza) And
-                            strData <> CStr(FKDef.genmKozaSyu.Ippan)) Then
+                            strData <> CStr(FKDef.genmKozaSyu.Futu)) Then
                             PO_ErrMsg = "引落口座種別 (" & CStr(i + 1) & "列目) に " &
                                         CStr(FKDef.genmKozaSyu.Toza) & "," &
-                                        CStr(FKDef.genmKozaSyu.Ippan) & " 以外の値が指定されています"
+                                        CStr(FKDef.genmKozaSyu.Futu) & " 以外の値が指定されています"
                             Exit Function
                         End If
                         If strData.Trim <> "" Then
@@ -1668,11 +1668,11 @@ Module MDL_F01_Toksk
                         PO_Struct.BIKOU3 = strData
 
                     Case CInt(MyId.SIYO_KBN)
-                        If strData <> CStr(FKDef.genmSiyoKbn.Mie_siyo) And
-                           strData <> CStr(FKDef.genmSiyoKbn.Siyo) Then
+                        If strData <> CStr(FKDef.genmSiyoKbn.SiyoOff) And
+                           strData <> CStr(FKDef.genmSiyoKbn.SiyoOn) Then
                             PO_ErrMsg = "使用区分 (" & CStr(i + 1) & "列目) に " &
-                                        CStr(FKDef.genmSiyoKbn.Mie_siyo) & "," &
-                                        CStr(FKDef.genmSiyoKbn.Siyo) & " 以外の値が指定されています"
+                                        CStr(FKDef.genmSiyoKbn.SiyoOff) & "," &
+                                        CStr(FKDef.genmSiyoKbn.SiyoOn) & " 以外の値が指定されています"
                             Exit Function
                         End If
                         PO_Struct.SIYO_KBN = CInt(strData)
@@ -2099,7 +2099,7 @@ Module MDL_F01_Toksk
                                 item.Text = "引落口座種別"
                                 item.ToolTipText &= vbCrLf & "振替依頼する、かつ、引落口座指定が「得意先で設定」の場合は指定必須"
                                 item.ToolTipText &= vbCrLf & ""
-                                item.ToolTipText &= vbCrLf & CStr(FKDef.genmKozaSyu.Ippan) & ":普通、" &
+                                item.ToolTipText &= vbCrLf & CStr(FKDef.genmKozaSyu.Futu) & ":普通、" &
                                                     CStr(FKDef.genmKozaSyu.Toza) & ":当座"
                             Case CInt(MyId.JIDO_KOZA_NO)
                                 item.Text = "引落口座番号"

@@ -62,4 +62,20 @@ Public Class CLS_M01_Kazei
         Return 0
     End Function
 
+    ''' <summary>課税コードの、指定日に施行中の税率(M01_KAZEI_BD: 施行日が指定日以前の最新行)。行が無ければ 0</summary>
+    Public Function GetZeirit(ByVal PI_Kazei As String, ByVal PI_Ymd As String, ByRef PO_Zeirit As Integer, ByRef PO_ErrMsg As String) As Integer
+        Dim ds As New DataSet
+        PO_ErrMsg = ""
+        PO_Zeirit = 0
+        Dim rtn As Com01Def.Com01Err = m_Com01.ExecuteAdapter("SELECT ZEIRIT FROM M01_KAZEI_BD WHERE KAZEI = @KAZEI AND SEKOU <= @YMD ORDER BY SEKOU DESC",
+                                                              ds, "BD", {New System.Data.SqlClient.SqlParameter("@KAZEI", PI_Kazei), New System.Data.SqlClient.SqlParameter("@YMD", PI_Ymd)})
+        If rtn = Com01Def.Com01Err.Ok Then
+            PO_Zeirit = CInt(ds.Tables("BD").Rows(0)("ZEIRIT"))
+        ElseIf rtn <> Com01Def.Com01Err.Inv Then
+            PO_ErrMsg = "課税率の取得に失敗しました。" & vbCrLf & m_Com01.ErrorMessage
+            Return -1
+        End If
+        Return 0
+    End Function
+
 End Class

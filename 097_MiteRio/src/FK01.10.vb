@@ -168,6 +168,8 @@ Partial Public Module FK01
     Public gunyWR_KEIYAKU_ID As String
     ''' <summary>検収から直接売上を作成する(KENSYU_DIRECT_URI)</summary>
     Public gunyKENSYU_DIRECT_URI As FKDef.genmKyokaKbn
+    ''' <summary>伝票の表示設定を担当者ごとに持つ(HYOJI_SETTEI_TANTO)</summary>
+    Public gunyHYOJI_SETTEI_TANTO As FKDef.genmKyokaKbn
     ''' <summary>検収で整備済数量を入力する(KENSYU_SEIBI_SUMI_SUR)</summary>
     Public gunyKENSYU_SEIBI_SUMI_SUR As FKDef.genmKyokaKbn
     ''' <summary>検収の検収日を空白で始める(KENSYU_INIT_KENSYU_YMD_BLANK)</summary>

@@ -223,6 +223,7 @@ Partial Public Module FK01
             gunyWEB_REPORT_OPTION = FKDef.genmWebReportOption.Nasi
             gunyWR_KEIYAKU_ID = ""
             gunyKENSYU_DIRECT_URI = FKDef.genmKyokaKbn.Nasi
+            gunyHYOJI_SETTEI_TANTO = FKDef.genmKyokaKbn.Nasi
             gunyKENSYU_SEIBI_SUMI_SUR = FKDef.genmKyokaKbn.Nasi
             gunyKENSYU_INIT_KENSYU_YMD_BLANK = FKDef.genmKyokaKbn.Nasi
             gunyKNSK_SIYO_HAJIMARU = False
@@ -581,6 +582,8 @@ Partial Public Module FK01
                                 gunyWR_KEIYAKU_ID = Trim(strUnyoVal)
                             Case "KENSYU_DIRECT_URI"
                                 gunyKENSYU_DIRECT_URI = strUnyoVal
+                            Case "HYOJI_SETTEI_TANTO"
+                                gunyHYOJI_SETTEI_TANTO = strUnyoVal
                             Case "KENSYU_SEIBI_SUMI_SUR"
                                 gunyKENSYU_SEIBI_SUMI_SUR = strUnyoVal
                             Case "KENSYU_INIT_KENSYU_YMD_BLANK"

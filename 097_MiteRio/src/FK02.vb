@@ -388,6 +388,9 @@ Public Module FK02
         Dim SUNPOU_3 As Decimal                                 ' 寸法３
         Dim SUNPOU_4 As Decimal                                 ' 寸法４
         Dim HIJYU As Decimal                                    ' 比重
+        Dim SUR_ZAIKO_TNK As Decimal                            ' 数量在庫単価 (M52_HIN.SUR_ZAI_TNK)
+        Dim JUR_ZAIKO_TNK As Decimal                            ' 重量在庫単価 (M52_HIN.JUR_ZAI_TNK)
+        Dim METUKE As Decimal                                   ' 目付
         '(2015/07/24) 'N.00↑
         Dim LOT_FL As genmLotFl                                 ' ロット管理フラグ
 
@@ -2294,6 +2297,9 @@ Public Module FK02
         PO_HinRec.SUNPOU_3 = CDec(PI_dtRow("SUNPOU_3")) ' 寸法３
         PO_HinRec.SUNPOU_4 = CDec(PI_dtRow("SUNPOU_4")) ' 寸法４
         PO_HinRec.HIJYU = CDec(PI_dtRow("HIJYU")) ' 比重
+        If PI_dtRow.Table.Columns.Contains("SUR_ZAI_TNK") Then PO_HinRec.SUR_ZAIKO_TNK = CDec(PI_dtRow("SUR_ZAI_TNK"))
+        If PI_dtRow.Table.Columns.Contains("JUR_ZAI_TNK") Then PO_HinRec.JUR_ZAIKO_TNK = CDec(PI_dtRow("JUR_ZAI_TNK"))
+        If PI_dtRow.Table.Columns.Contains("METUKE") Then PO_HinRec.METUKE = CDec(PI_dtRow("METUKE"))
         ' Option Strict Off lets these Integer values go into the enum fields without a cast.
         PO_HinRec.LOT_FL = CInt(PI_dtRow("LOT_FL")) ' ロット管理フラグ
         PO_HinRec.JUR_HSU_FL = CInt(PI_dtRow("JUR_HSU_FL")) ' 重量変動フラグ

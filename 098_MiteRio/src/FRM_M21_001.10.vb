@@ -156,7 +156,7 @@ Partial Public Class FRM_M21_001
                     End If
                 End If
 
-                If rtype.KousinSiji = MstDef.defKousin.Non Then Continue For
+                If rtype.KousinSiji = MstDef.defKousin.Skip Then Continue For
 
                 ' Columns 2, 3 and 14 are fixed positions for code, name and CNTER. A delete sends
                 ' only the code.
@@ -453,7 +453,7 @@ Partial Public Class FRM_M21_001
                     ' On No, editing resumes at the last cell, or at the code column of row 0 when
                     ' m_curRow is below zero.
                     If m_curRow < 0 Then
-                        ShowEditor(0, FRM_COM01_001_SPREAD_CELL_IDX.CODE)
+                        ShowEditor(0, m_cdCol)
                     Else
                         ShowEditor(m_curRow, m_curCol)
                     End If

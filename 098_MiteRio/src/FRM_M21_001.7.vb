@@ -608,7 +608,7 @@ Partial Public Class FRM_M21_001
 
                     ' refWrite is cleared at the top of each row. A new row ticked for deletion
                     ' and an unchanged existing row get no instruction and are left out here.
-                    If refWrite.KousinSiji <> MstDef.defKousin.None Then
+                    If refWrite.KousinSiji <> MstDef.defKousin.Skip Then
 
                         ' The code is read from column 2 for every instruction, deletions
                         ' included.
@@ -799,7 +799,7 @@ Partial Public Class FRM_M21_001
 
                     ' Rows with no instruction after the clear at the top of the loop are left
                     ' out.
-                    If refWrite.KousinSiji <> MstDef.defKousin.None Then
+                    If refWrite.KousinSiji <> MstDef.defKousin.Skip Then
 
                         refWrite.CD = .Cells(ii, 2).Text
 
@@ -972,7 +972,7 @@ Partial Public Class FRM_M21_001
 
                     End If
 
-                    If refWrite.KousinSiji <> MstDef.defKousin.None Then
+                    If refWrite.KousinSiji <> MstDef.defKousin.Skip Then
 
                         ' PI_Kbn is stamped on every queued row, deletions included, so one call
                         ' writes rows for a single category only.

@@ -192,7 +192,7 @@ Partial Public Class FRM_M21_001
 
                 ' Only rows with an action reach the write list; an empty list makes the write
                 ' function return 0 without opening a transaction.
-                If WriteData.KousinSiji <> MstDef.defKousin.None Then '-- 更新データ・セット --'
+                If WriteData.KousinSiji <> MstDef.defKousin.Skip Then '-- 更新データ・セット --'
                     ' Column 2 holds the code for every action; a delete carries only this field.
                     WriteData.CD = shtMain.Cells(i, 2).Text
 
@@ -392,7 +392,7 @@ Partial Public Class FRM_M21_001
                     End If
                 End If
 
-                If WriteData.KousinSiji <> MstDef.defKousin.None Then '-- 更新データ・セット --'
+                If WriteData.KousinSiji <> MstDef.defKousin.Skip Then '-- 更新データ・セット --'
                     WriteData.KOUSYU_CD = shtMain.Cells(i, 2).Text
 
                     If WriteData.KousinSiji = MstDef.defKousin.Add Or _
@@ -588,7 +588,7 @@ Partial Public Class FRM_M21_001
                     End If
                 End If
 
-                If WriteData.KousinSiji <> MstDef.defKousin.None Then '-- 更新データ・セット --'
+                If WriteData.KousinSiji <> MstDef.defKousin.Skip Then '-- 更新データ・セット --'
                     WriteData.HYOMEN_CD = shtMain.Cells(i, 2).Text
 
                     If WriteData.KousinSiji = MstDef.defKousin.Add Or _
@@ -780,7 +780,7 @@ Partial Public Class FRM_M21_001
                     End If
                 End If
 
-                If WriteData.KousinSiji <> MstDef.defKousin.None Then '-- 更新データ・セット --'
+                If WriteData.KousinSiji <> MstDef.defKousin.Skip Then '-- 更新データ・セット --'
                     WriteData.CD = shtMain.Cells(i, 2).Text
 
                     If WriteData.KousinSiji = MstDef.defKousin.Add Or _
@@ -970,7 +970,7 @@ Partial Public Class FRM_M21_001
                     End If
                 End If
 
-                If WriteData.KousinSiji <> MstDef.defKousin.None Then '-- 更新データ・セット --'
+                If WriteData.KousinSiji <> MstDef.defKousin.Skip Then '-- 更新データ・セット --'
                     WriteData.KEIJOU_CD = shtMain.Cells(i, 2).Text
 
                     If WriteData.KousinSiji = MstDef.defKousin.Add Or _

@@ -53,8 +53,13 @@ Public Class F10Tests
         FK01.gcnnMain.RunSql("DELETE FROM C15_UNYO WHERE KAISYA_CD='0001' AND PG_ID='F10' AND UNYO_KEY='CALC_GENKA_KAISUU'", 0)
     End Sub
 
+    Private ReadOnly m_oldKaisiYmd As String = FK01.gunyZAIKO_KAISI_YMD
+    Private ReadOnly m_oldKessanMd As String = FK01.gunyKESSAN_MD
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Dim msg As String = ""
+        FK01.gunyZAIKO_KAISI_YMD = m_oldKaisiYmd
+        FK01.gunyKESSAN_MD = m_oldKessanMd
         UnyoSettingsModule.UpdateUnyoINP_MIN_YMD(m_inpMinYmd, msg)
         Cleanup()
         If m_kaisu IsNot Nothing Then

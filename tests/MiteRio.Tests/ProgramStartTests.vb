@@ -8,6 +8,11 @@ Public Class ProgramStartTests
 
     <Theory>
     <InlineData("M66")>
+    <InlineData("F01")>
+    <InlineData("M21")>
+    <InlineData("F03")>
+    <InlineData("D55")>
+    <InlineData("D51")>
     <InlineData("LU01")>
     <InlineData("LS01")>
     <InlineData("M42")>
