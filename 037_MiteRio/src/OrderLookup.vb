@@ -683,6 +683,10 @@ Public Module OrderLookup
 		Public TAN_RM As String         '担当者略名
 		Public JIGYOU_RM As String         '事業所略名
 
+		' 受注明細 (D41 の明細に写す)。この参照は受注を選ぶだけで明細行を返さないので 0 のまま。
+		Public JMEI_SEQ As Integer         '受注明細SEQ
+		Public LINE_NO As Integer          '行№
+
 		Public Sub Initialize()
 			KAISYA_CD = ""
 			JDATA_NO = 0

@@ -181,7 +181,7 @@ Public Class FRM_FK18_URI
 
             ' Hiding has to happen here, before Load, because RestoreColWidth only restores widths
             ' of visible columns.
-            If SystemFlags.gunyUSE_SUNPOU_3 = 0 Then
+            If FK01.gunyUSE_SUNPOU_3 = 0 Then
                 spd1_Main.Columns(colIdx.SUNPOU_3).Visible = False
                 Me.lblSunpou3_Title.Visible = False
                 Me.txtSunpou3.Visible = False
@@ -277,7 +277,7 @@ Public Class FRM_FK18_URI
                 ' maximized. 0 restores the saved position and size.
                 Select Case CInt(wkValue)
                     Case 1
-                        FocusHelper.COM09_LocateForm(Me, FocusHelper.Com09_PosH.Right, FocusHelper.Com09_PosV.Top)
+                        Com09.COM09_LocateForm(Me, Com09.Com09_PosH.Right, Com09.Com09_PosV.Top)
 
                     Case 2
                         Me.WindowState = FormWindowState.Maximized
@@ -298,7 +298,7 @@ Public Class FRM_FK18_URI
                 End Select
             Else
                 ' Reached when there is no saved state yet or the value is not numeric.
-                FocusHelper.COM09_LocateForm(Me, FocusHelper.Com09_PosH.Right, FocusHelper.Com09_PosV.Top)
+                Com09.COM09_LocateForm(Me, Com09.Com09_PosH.Right, Com09.Com09_PosV.Top)
             End If
 
             ' 全売上先で検索
@@ -632,7 +632,7 @@ Public Class FRM_FK18_URI
             Else
                 '入力不可
                 .Enabled = False
-                .BackColor = ControlDefaults.lockedBackColor
+                .BackColor = CtlDef.lockedBackColor
             End If
         End With
     End Sub
@@ -660,7 +660,7 @@ Public Class FRM_FK18_URI
             em.Clear()
 
             ' 全コントロールにショートカットキー制御を設定（通常コントロール）
-            ControlDefaults.SetShortcuts(Me, Me.GcShortcut1, em.ToArray, True)
+            CtlDef.SetShortcuts(Me, Me.GcShortcut1, em.ToArray, True)
 
             SetShortcutsAll = 0
         Catch ex As Exception

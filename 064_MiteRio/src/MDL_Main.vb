@@ -51,13 +51,13 @@ Module MDL_Main
                 ' SetCompatibleTextRenderingDefault throws after that.
                 Application.EnableVisualStyles()
                 Application.SetCompatibleTextRenderingDefault(False)
-                SystemFlags.gstrPgID = C_PG_ID
+                FK01.gstrPgID = C_PG_ID
                 ' On a nonzero result, Finally still shows errMsg and releases the mutex, but
                 ' FK01_Finalize is skipped.
-                If SystemFlags.FK01_Initialize(True, errMsg) <> 0 Then
+                If FK01.FK01_Initialize(True, errMsg) <> 0 Then
                     Exit Sub
                 End If
-                SystemFlags.FK01_WriteOpeLog("起動", "")
+                FK01.FK01_WriteOpeLog("起動", "")
                 Dim frm As New OrderInputForm
                 ' An Abort result set while the form is being constructed means it must not be
                 ' run. It is only disposed.
@@ -66,7 +66,7 @@ Module MDL_Main
                 Else
                     frm.Dispose()
                 End If
-                SystemFlags.FK01_Finalize()
+                FK01.FK01_Finalize()
             End If
         Catch ex As Exception
             ' Frame 0 of a new StackTrace is Main itself, so the message names Main rather than
@@ -89,30 +89,30 @@ Module MDL_Main
         Public Old_TOKSK_CD As String
         Public Old_TOKSK_NM1 As String
         Public Old_TOKSK_NM2 As String
-        Public Old_TAX_PROC_FL As Definitions.genmTaxProcFl
-        Public Old_GENKAKE_FL As Definitions.genmGenKakeFl
+        Public Old_TAX_PROC_FL As FKDef.genmTaxProcFl
+        Public Old_GENKAKE_FL As FKDef.genmGenKakeFl
         Public Old_SEQSK_CD As String
 
         Public New_TOKSK_CD As String
         Public New_TOKSK_NM1 As String
         Public New_TOKSK_NM2 As String
-        Public New_TAX_PROC_FL As Definitions.genmTaxProcFl
-        Public New_GENKAKE_FL As Definitions.genmGenKakeFl
+        Public New_TAX_PROC_FL As FKDef.genmTaxProcFl
+        Public New_GENKAKE_FL As FKDef.genmGenKakeFl
 
         Public Sub Initialize()
             Old_JDATA_NO = 0
             Old_TOKSK_CD = ""
             Old_TOKSK_NM1 = ""
             Old_TOKSK_NM2 = ""
-            Old_TAX_PROC_FL = Definitions.genmTaxProcFl.Nasi
-            Old_GENKAKE_FL = Definitions.genmGenKakeFl.Kake
+            Old_TAX_PROC_FL = FKDef.genmTaxProcFl.Nasi
+            Old_GENKAKE_FL = FKDef.genmGenKakeFl.Kake
             Old_SEQSK_CD = ""
 
             New_TOKSK_CD = ""
             New_TOKSK_NM1 = ""
             New_TOKSK_NM2 = ""
-            New_TAX_PROC_FL = Definitions.genmTaxProcFl.Nasi
-            New_GENKAKE_FL = Definitions.genmGenKakeFl.Kake
+            New_TAX_PROC_FL = FKDef.genmTaxProcFl.Nasi
+            New_GENKAKE_FL = FKDef.genmGenKakeFl.Kake
         End Sub
 
     End Structure
@@ -123,7 +123,7 @@ Module MDL_Main
         ''' <summary>行Index</summary>
         Public LINE_NO As Integer
         ''' <summary>出荷フラグ</summary>
-        Public SYUKKA_FL As Definitions.genmSyukkaFl
+        Public SYUKKA_FL As FKDef.genmSyukkaFl
         ''' <summary>明細SEQ</summary>
         Public MEI_SEQ As Integer
         ''' <summary>納期YMD</summary>
@@ -131,18 +131,18 @@ Module MDL_Main
         ''' <summary>受注引当時状態</summary>
         Public JYU_HIKIATE_FL As Integer
         ''' <summary>更新指示</summary>
-        Public KousinSiji As OrderClass.ChangeInstructionKind
+        Public KousinSiji As CLS_D06_Jyu.enmKouSiji
         ''' <summary>１行の可能在庫引当(複数の倉庫に引当可能)</summary>
         Public OneMeisaiYukozaikoHikiateInfo As List(Of typZaikoHikiateInfo_OneZaiko)
 
 
         Public Sub Initialize()
             LINE_NO = 0
-            SYUKKA_FL = Definitions.genmSyukkaFl.Mi
+            SYUKKA_FL = FKDef.genmSyukkaFl.Mi
             MEI_SEQ = 0
             NOUKI_YMD = ""
             JYU_HIKIATE_FL = 0
-            KousinSiji = OrderClass.ChangeInstructionKind.Skip
+            KousinSiji = CLS_D06_Jyu.enmKouSiji.Skip
             ' The list is a reference, so copies of this structure made after Initialize share one
             ' list.
             OneMeisaiYukozaikoHikiateInfo = New List(Of typZaikoHikiateInfo_OneZaiko)

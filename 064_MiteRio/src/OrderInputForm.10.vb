@@ -1,5 +1,5 @@
 Partial Public Class OrderInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '---------------------------------------------------------------------------
     '
@@ -102,7 +102,7 @@ Partial Public Class OrderInputForm
                 ' the value the row had on entry.
                 strDenno = SpdComm.GetCellValue_String(spd1_Main, intNowRow + m_SpdInfo.Fld(47).Dan, m_SpdInfo.Fld(47).Retu)
 
-                SlipMaster.FK07_GetDenkuIdx(m_DenkuJyu, strDenno)
+                FK07.FK07_GetDenkuIdx(m_DenkuJyu, strDenno)
 
                 '伝区＋規格関連項目のワーク内容へのセット
                 'データが設定されている場合、マスタから項目を取得してSPREADセット
@@ -139,9 +139,9 @@ Partial Public Class OrderInputForm
                             ' record.
                             If strValue <> m_MeisaiInput_Hin.HIN_CD Then
                                 '変更された場合、再検索
-                                If ItemSearch.FK02_Search_Hin(strValue, False, ItemSearch.UsageFlag.SiyoOn, "", "", "", 0, 0, 0, 0, 0, 0, 0) = 0 Then
+                                If FK02.FK02_Search_Hin(strValue, False, FK02.FK02Siyokbn.SiyoOn, "", "", "", 0, 0, 0, 0, 0, 0, 0) = 0 Then
                                     'ワーク更新
-                                    m_MeisaiInput_Hin = ItemSearch.gusrFK02_Hin
+                                    m_MeisaiInput_Hin = FK02.gusrFK02_Hin
                                 Else
                                     '該当なしの場合、戻す。
                                     CType(m_curEditor, Ctl_GcColorText).Text = ""
@@ -176,9 +176,9 @@ Partial Public Class OrderInputForm
                         ' from txtEditorStr_Nm, not strValue. Otherwise the cached code is written
                         ' unchanged.
                         If m_MeisaiInput_Souko.SOUKO_CD.Trim = "" Then
-                            Call ItemSearch.FK02_Search_Souko(txtEditorStr_Nm.Text.Trim, False, ItemSearch.UsageFlag.SiyoAll, "")
-                            m_MeisaiInput_Souko.SOUKO_CD = ItemSearch.gusrFK02_Souko.SOUKO_CD
-                            m_MeisaiInput_Souko.SOUKO_RM = ItemSearch.gusrFK02_Souko.SOUKO_RM
+                            Call FK02.FK02_Search_Souko(txtEditorStr_Nm.Text.Trim, False, FK02.FK02Siyokbn.SiyoAll, "")
+                            m_MeisaiInput_Souko.SOUKO_CD = FK02.gusrFK02_Souko.SOUKO_CD
+                            m_MeisaiInput_Souko.SOUKO_RM = FK02.gusrFK02_Souko.SOUKO_RM
                         End If
                         SpdComm.SetCellValue_String(spd1_Main, intNowRow + m_SpdInfo.Fld(22).Dan, m_SpdInfo.Fld(22).Retu, m_MeisaiInput_Souko.SOUKO_CD, BlnUpdate)
                         If BlnUpdate = True Then
@@ -212,7 +212,7 @@ Partial Public Class OrderInputForm
                         End If
 
                     Case 28 '摘要コード
-                        strValue = DateFormatter.Com06_StrCut(strValue, 4, "L", False).Trim
+                        strValue = Com06.Com06_StrCut(strValue, 4, "L", False).Trim
 
                         SpdComm.SetCellValue_String(spd1_Main, intNowRow + m_SpdInfo.Fld(28).Dan, m_SpdInfo.Fld(28).Retu, strValue, BlnUpdate)
 
@@ -267,9 +267,9 @@ Partial Public Class OrderInputForm
                             ' blank the editor and the cache when nothing is found.
                             If strValue <> m_MeisaiInput_Sirsk.SIRSK_CD Then
                                 '変更された場合、再検索
-                                If ItemSearch.FK02_Search_Sirsk(strValue, False, ItemSearch.UsageFlag.SiyoOn, "") = 0 Then
+                                If FK02.FK02_Search_Sirsk(strValue, False, FK02.FK02Siyokbn.SiyoOn, "") = 0 Then
                                     'ワーク更新
-                                    m_MeisaiInput_Sirsk = ItemSearch.gusrFK02_Sirsk
+                                    m_MeisaiInput_Sirsk = FK02.gusrFK02_Sirsk
                                 Else
                                     '該当なしの場合、戻す。
                                     CType(m_curEditor, Ctl_GcColorText).Text = ""
@@ -385,7 +385,7 @@ Partial Public Class OrderInputForm
             ' Shift+Tab arrives as Tab Or Shift, so it is not equal to Keys.Tab and goes to the
             ' base handling.
             If keyData = Keys.Tab Then
-                Call FocusHelper.SetFocusToNextControl(Me, DetailSpread, True, True, True)
+                Call Com09.SetFocusToNextControl(Me, DetailSpread, True, True, True)
                 Return True
             Else
                 Return MyBase.ProcessDialogKey(keyData)

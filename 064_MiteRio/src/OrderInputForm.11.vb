@@ -4,7 +4,7 @@ Imports FarPoint.Win.Spread.CellType
 
 
 Partial Public Class OrderInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 
     'F05: 更新
@@ -29,7 +29,7 @@ Partial Public Class OrderInputForm
 
         Try
             'ドロップダウンが開いている場合は処理しない
-            If ControlDefaults.GetCustomControlIsDroppedDown(sender) Then
+            If CtlDef.GetCustomControlIsDroppedDown(sender) Then
                 'グリッド内のコンボボックスの場合
                 If IsNumeric(m_curEditor.Tag) Then
                     iSpdFldIdx = CInt(m_curEditor.Tag)
@@ -584,7 +584,7 @@ Partial Public Class OrderInputForm
                 Else
                     ' Reached when ctlFocus is Nothing after an early exit or exception, or when
                     ' the chosen control is disabled in the new mode.
-                    FocusHelper.SetFocusToNextControl(Me, pnlKey, True, True, True)
+                    Com09.SetFocusToNextControl(Me, pnlKey, True, True, True)
                 End If
                 ctlFocus = Nothing
             Catch ex As Exception
@@ -646,7 +646,7 @@ Partial Public Class OrderInputForm
                 If (Not ctlFocus Is Nothing) AndAlso ctlFocus.Enabled Then
                     ctlFocus.Focus()
                 Else
-                    FocusHelper.SetFocusToNextControl(Me, pnlKey, True, True, True)
+                    Com09.SetFocusToNextControl(Me, pnlKey, True, True, True)
                 End If
                 ctlFocus = Nothing
             Catch ex As Exception

@@ -3,7 +3,7 @@ Imports FarPoint.Win.Spread.CellType
 Imports GrapeCity.Win.Editors
 
 Partial Public Class OrderInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "コピー【追加】（F3)（SubModeCopyAdd_2）"
 
@@ -24,18 +24,18 @@ Partial Public Class OrderInputForm
 
             HensuuClear_On_DataInput()  '---(1)---
 
-            Dim grYukoZaiko_Pickup As New List(Of OrderClass.AvailableStockRecord)
+            Dim grYukoZaiko_Pickup As New List(Of CLS_D06_Jyu.gtypYukoZaiko)
 
             Dim strDenNextNo As String = "" '---(2)---
             ' Numbering uses the source order's DEN_YMD, read before m_JyuOld is cleared below. If
             ' SAIBANHOU is genmSaibanHou.Nyuryoku, the slip number box is left empty for the user
             ' to fill in. Any non-zero return ends the copy.
-            iRet = SystemFlags.FK01_GetSaiban(False, "4", m_JyuOld.DEN_YMD, m_Saiban.SAIBANHOU, _
+            iRet = FK01.FK01_GetSaiban(False, "4", m_JyuOld.DEN_YMD, m_Saiban.SAIBANHOU, _
                                        m_Saiban.DATA_NO, m_Saiban.DEN_NO, strGmnMsg, _
                                        m_Saiban.MIN_NO, m_Saiban.MAX_NO)
             If iRet <> 0 Then
                 Exit Try
-            ElseIf m_Saiban.SAIBANHOU <> Definitions.genmSaibanHou.Nyuryoku Then
+            ElseIf m_Saiban.SAIBANHOU <> FKDef.genmSaibanHou.Nyuryoku Then
                 strDenNextNo = CStr(m_Saiban.DEN_NO)
             End If
 
@@ -63,7 +63,7 @@ Partial Public Class OrderInputForm
             ' This lookup runs before anything below reads m_Toksk (CNTER_Tok and the price
             ' arguments). Return 15 gets its own message; any other non-zero code ends the copy
             ' with whatever message strGmnMsg already holds.
-            iRet = GetTokskStruct(g_CopySetting.New_TOKSK_CD, "", MasterDefinitions.defFindSiyoKbn.SiyoOn)
+            iRet = GetTokskStruct(g_CopySetting.New_TOKSK_CD, "", MstDef.defFindSiyoKbn.SiyoOn)
             If iRet <> 0 Then
                 If iRet = 15 Then    '---(4)---
                     strGmnMsg = "新伝票に指定された得意先コードは、他端末もしくは自端末で" & vbCrLf & _
@@ -104,7 +104,7 @@ Partial Public Class OrderInputForm
                 ' Each detail is read out, changed and written back to .Bd(ii). If OrderDetail is
                 ' a value type, changing tData alone would not reach the list.
                 For ii As Integer = 0 To .Bd.Count - 1
-                    Dim tData As OrderClass.OrderDetail = .Bd(ii)
+                    Dim tData As CLS_D06_Jyu.gtypJyuBd = .Bd(ii)
                     tData.RelayCutMeiCnt = 0
                     tData.RelayPrdMeiCnt = 0
                     .Bd(ii) = tData
@@ -154,17 +154,17 @@ Partial Public Class OrderInputForm
 
                 ' Only DenUti prices tax-inclusive (Komi). Every other TAX_PROC_FL, including an
                 ' unknown value, prices tax-exclusive (Nuki).
-                If m_Target.TAX_PROC_FL = Definitions.genmTaxProcFl.DenUti Then
-                    .ZeiType = UnitPriceCalculator.FK08ZeiType.Komi
+                If m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.DenUti Then
+                    .ZeiType = FK08.FK08ZeiType.Komi
                 Else
-                    .ZeiType = UnitPriceCalculator.FK08ZeiType.Nuki
+                    .ZeiType = FK08.FK08ZeiType.Nuki
                 End If
 
                 .TAX_HSU_FL = m_Toksk.TAX_HSU_FL
                 .KNG_HSU_FL = m_Toksk.KNG_HSU_FL
 
-                .TOKHIN_TANKA_KBN = SystemFlags.gunyTOKHIN_TANKA_KBN
-                .USE_LASTTANKA = SystemFlags.gkinoJYU_USE_LASTTANKA
+                .TOKHIN_TANKA_KBN = FK01.gunyTOKHIN_TANKA_KBN
+                .USE_LASTTANKA = FK01.gkinoJYU_USE_LASTTANKA
             End With
 
             Dim blnWriteTaxInfoToGrid As Boolean = False
@@ -217,14 +217,14 @@ Partial Public Class OrderInputForm
                 End With
                 ' Negative results end the processing. Zero or positive results replace m_Tanto
                 ' with the search result, overwriting the fields copied from the order just above.
-                iRet = ItemSearch.FK02_Search_Tanto(txtTanCd.Text, False, ItemSearch.UsageFlag.SiyoAll, "", "")
+                iRet = FK02.FK02_Search_Tanto(txtTanCd.Text, False, FK02.FK02Siyokbn.SiyoAll, "", "")
                 If iRet < 0 Then
                     Exit Try
                 Else
-                    m_Tanto = ItemSearch.gusrFK02_Tanto
+                    m_Tanto = FK02.gusrFK02_Tanto
                 End If
 
-                If SystemFlags.gkinoJYU_USE_GOTANTOU = True Then
+                If FK01.gkinoJYU_USE_GOTANTOU = True Then
                     txtGotantou.Text = .GOTANTOU
                 Else
                     txtGotantou.Text = ""
@@ -240,14 +240,14 @@ Partial Public Class OrderInputForm
                 txtAdr1.Text = ""
                 txtAdr2.Text = ""
                 txtTelNo.Text = ""
-                If SystemFlags.gkinoJYU_USE_NOUNYUSAKI = True Then
+                If FK01.gkinoJYU_USE_NOUNYUSAKI = True Then
 
                     txtNounyuCd.Text = .NOUNYU_CD
                     txtNounyuCd.Modified = False
                     txtNounyuNm1.Text = .NOUNYU_NM1
                     txtNounyuNm2.Text = .NOUNYU_NM2
 
-                    If SystemFlags.gkinoJYU_USE_NOUNYUSAKIADR = True Then
+                    If FK01.gkinoJYU_USE_NOUNYUSAKIADR = True Then
 
                         txtPostNo.Text = .POST_NO
                         txtAdr1.Text = .ADR1
@@ -258,7 +258,7 @@ Partial Public Class OrderInputForm
 
                 End If
 
-                If SystemFlags.gkinoJYU_USE_TIKU = True Then
+                If FK01.gkinoJYU_USE_TIKU = True Then
                     txtTikuCd.Text = .TIKU_CD
                     lblTikuNm.Text = .TIKU_NM
                 Else
@@ -266,19 +266,19 @@ Partial Public Class OrderInputForm
                     lblTikuNm.Text = ""
                 End If
 
-                If SystemFlags.gkinoJYU_USE_TOKSKTNO = True Then
+                If FK01.gkinoJYU_USE_TOKSKTNO = True Then
                     txtTokskTno.Text = .TOKSK_TNO
                 Else
                     txtTokskTno.Text = ""
                 End If
 
-                If SystemFlags.gunyUSE_KENMEI = Definitions.genmKyokaKbn.Ari Then
+                If FK01.gunyUSE_KENMEI = FKDef.genmKyokaKbn.Ari Then
                     txtKenmei.Text = .KENMEI
                 Else
                     txtKenmei.Text = ""
                 End If
 
-                If SystemFlags.gkinoJYU_USE_TEKIYOU = True Then
+                If FK01.gkinoJYU_USE_TEKIYOU = True Then
                     txtTekiCd.Text = .TEKI_CD
                     txtTekiCd.Modified = False
                     txtTekiNm1.Text = .TEKI_NM1
@@ -292,17 +292,17 @@ Partial Public Class OrderInputForm
 
                 SetRadGenkakeFl(m_Target.GENKAKE_FL)
 
-                If SystemFlags.gkinoJYU_USE_MEMO = True Then
+                If FK01.gkinoJYU_USE_MEMO = True Then
                     m_Target.MEMO = .MEMO
                 Else
                     m_Target.MEMO = ""
                 End If
                 If m_Target.MEMO.Trim = "" Then
                     btnMemo.Text = "メモ 無"
-                    btnMemo.BackColor = ControlDefaults.btnColorMemoOff
+                    btnMemo.BackColor = CtlDef.btnColorMemoOff
                 Else
                     btnMemo.Text = "メモ 有"
-                    btnMemo.BackColor = ControlDefaults.btnColorMemoOn
+                    btnMemo.BackColor = CtlDef.btnColorMemoOn
                 End If
                 ' Line breaks become spaces so that a multi-line memo fits the single-line label.
                 lblMemo.Text = m_Target.MEMO.Trim.Replace(ChrW(13), " ").Replace(ChrW(10), " ")
@@ -319,7 +319,7 @@ Partial Public Class OrderInputForm
 
                 ' The upload checkbox always starts unchecked and disabled. The web report option
                 ' controls only whether it is visible.
-                If SystemFlags.gunyWEB_REPORT_OPTION = Definitions.genmWebReportOption.Ari Then
+                If FK01.gunyWEB_REPORT_OPTION = FKDef.genmWebReportOption.Ari Then
                     chkDenchoUpload.Visible = True
                     chkDenchoUpload.Checked = False
                     chkDenchoUpload.Enabled = False
@@ -332,10 +332,10 @@ Partial Public Class OrderInputForm
                 ChangeVisible_cboDenkuList(m_Target.GENKAKE_FL)
                 ' Cash takes the index of slip code "420"; any other GENKAKE_FL takes "410".
                 Select Case m_Target.GENKAKE_FL
-                    Case Definitions.genmGenKakeFl.Cash
-                        m_nInitDenkuIdx = SlipMaster.FK07_GetDenkuIdx(m_DenkuJyu, "420")
+                    Case FKDef.genmGenKakeFl.Cash
+                        m_nInitDenkuIdx = FK07.FK07_GetDenkuIdx(m_DenkuJyu, "420")
                     Case Else
-                        m_nInitDenkuIdx = SlipMaster.FK07_GetDenkuIdx(m_DenkuJyu, "410")
+                        m_nInitDenkuIdx = FK07.FK07_GetDenkuIdx(m_DenkuJyu, "410")
                 End Select
 
 
@@ -354,7 +354,7 @@ Partial Public Class OrderInputForm
                     .Modified = False
                 End With
                 Select Case m_Target.TAX_PROC_FL
-                    Case Definitions.genmTaxProcFl.DenSoto, Definitions.genmTaxProcFl.DenMeisaiSoto
+                    Case FKDef.genmTaxProcFl.DenSoto, FKDef.genmTaxProcFl.DenMeisaiSoto
                         With lblZeiSum_Title
                             .Text = "外税計"
                             .Visible = True
@@ -364,7 +364,7 @@ Partial Public Class OrderInputForm
                             .SideButtons(0).Enabled = True
                             .Visible = True
                         End With
-                    Case Definitions.genmTaxProcFl.DenUti
+                    Case FKDef.genmTaxProcFl.DenUti
                         With lblZeiSum_Title
                             .Text = "内税計"
                             .Visible = True
@@ -446,7 +446,7 @@ Partial Public Class OrderInputForm
                 If objGmnCntrl IsNot Nothing AndAlso objGmnCntrl.Enabled = True Then
                     objGmnCntrl.Focus()
                 Else
-                    FocusHelper.SetFocusToNextControl(Me, HeaderPanel, True, True, True)
+                    Com09.SetFocusToNextControl(Me, HeaderPanel, True, True, True)
                 End If
                 objGmnCntrl = Nothing
             Catch ex As Exception
@@ -546,13 +546,13 @@ Partial Public Class OrderInputForm
                     lblTanRm.Text = .TAN_RM.Trim
                     lblJigyouRm.Text = .JIGYOU_RM
                 End With
-                If ItemSearch.FK02_Search_Tanto(txtTanCd.Text, False, ItemSearch.UsageFlag.SiyoAll, "", "") < 0 Then
+                If FK02.FK02_Search_Tanto(txtTanCd.Text, False, FK02.FK02Siyokbn.SiyoAll, "", "") < 0 Then
                     Exit Try
                 Else
-                    m_Tanto = ItemSearch.gusrFK02_Tanto
+                    m_Tanto = FK02.gusrFK02_Tanto
                 End If
 
-                If SystemFlags.gkinoJYU_USE_GOTANTOU = True Then
+                If FK01.gkinoJYU_USE_GOTANTOU = True Then
                     txtGotantou.Text = .GOTANTOU
                 Else
                     txtGotantou.Text = ""
@@ -566,14 +566,14 @@ Partial Public Class OrderInputForm
                 txtAdr1.Text = ""
                 txtAdr2.Text = ""
                 txtTelNo.Text = ""
-                If SystemFlags.gkinoJYU_USE_NOUNYUSAKI = True Then
+                If FK01.gkinoJYU_USE_NOUNYUSAKI = True Then
 
                     txtNounyuCd.Text = .NOUNYU_CD
                     txtNounyuCd.Modified = False
                     txtNounyuNm1.Text = .NOUNYU_NM1
                     txtNounyuNm2.Text = .NOUNYU_NM2
 
-                    If SystemFlags.gkinoJYU_USE_NOUNYUSAKIADR = True Then
+                    If FK01.gkinoJYU_USE_NOUNYUSAKIADR = True Then
 
                         txtPostNo.Text = .POST_NO
                         txtAdr1.Text = .ADR1
@@ -584,7 +584,7 @@ Partial Public Class OrderInputForm
 
                 End If
 
-                If SystemFlags.gkinoJYU_USE_TIKU = True Then
+                If FK01.gkinoJYU_USE_TIKU = True Then
                     txtTikuCd.Text = .TIKU_CD
                     lblTikuNm.Text = .TIKU_NM
                 Else
@@ -592,19 +592,19 @@ Partial Public Class OrderInputForm
                     lblTikuNm.Text = ""
                 End If
 
-                If SystemFlags.gkinoJYU_USE_TOKSKTNO = True Then
+                If FK01.gkinoJYU_USE_TOKSKTNO = True Then
                     txtTokskTno.Text = .TOKSK_TNO
                 Else
                     txtTokskTno.Text = ""
                 End If
 
-                If SystemFlags.gunyUSE_KENMEI = Definitions.genmKyokaKbn.Ari Then
+                If FK01.gunyUSE_KENMEI = FKDef.genmKyokaKbn.Ari Then
                     txtKenmei.Text = .KENMEI
                 Else
                     txtKenmei.Text = ""
                 End If
 
-                If SystemFlags.gkinoJYU_USE_TEKIYOU = True Then
+                If FK01.gkinoJYU_USE_TEKIYOU = True Then
                     txtTekiCd.Text = .TEKI_CD
                     txtTekiCd.Modified = False
                     txtTekiNm1.Text = .TEKI_NM1
@@ -618,17 +618,17 @@ Partial Public Class OrderInputForm
 
                 SetRadGenkakeFl(m_Target.GENKAKE_FL)
 
-                If SystemFlags.gkinoJYU_USE_MEMO = True Then
+                If FK01.gkinoJYU_USE_MEMO = True Then
                     m_Target.MEMO = .MEMO
                 Else
                     m_Target.MEMO = ""
                 End If
                 If m_Target.MEMO.Trim = "" Then
                     btnMemo.Text = "メモ 無"
-                    btnMemo.BackColor = ControlDefaults.btnColorMemoOff
+                    btnMemo.BackColor = CtlDef.btnColorMemoOff
                 Else
                     btnMemo.Text = "メモ 有"
-                    btnMemo.BackColor = ControlDefaults.btnColorMemoOn
+                    btnMemo.BackColor = CtlDef.btnColorMemoOn
                 End If
                 lblMemo.Text = m_Target.MEMO.Trim.Replace(ChrW(13), " ").Replace(ChrW(10), " ")
 
@@ -639,7 +639,7 @@ Partial Public Class OrderInputForm
 
                 Dim dsChobo As DataSet
                 Dim strFileUrl As String
-                If SystemFlags.gunyWEB_REPORT_OPTION = Definitions.genmWebReportOption.Ari Then
+                If FK01.gunyWEB_REPORT_OPTION = FKDef.genmWebReportOption.Ari Then
                     chkDenchoUpload.Visible = True
                     chkDenchoUpload.Checked = False
                     chkDenchoUpload.Enabled = False
@@ -667,7 +667,7 @@ Partial Public Class OrderInputForm
                             ' then the contract ID, "in", PG_ID and UP_FILE_NM. Text shows
                             ' DW_FILE_NM, so Text and Tag differ here.
                             strFileUrl = "https://" & MDL_FK30_WebReport.m_WRAzureInfo.ST_USER & ".file.core.windows.net/" & _
-                                         SystemFlags.gunyWR_KEIYAKU_ID & "/in/" & MDL_FK30_WebReport.m_PgTableInfo.PG_ID & "/" & _
+                                         FK01.gunyWR_KEIYAKU_ID & "/in/" & MDL_FK30_WebReport.m_PgTableInfo.PG_ID & "/" & _
                                          CStr(dsChobo.Tables(0).Rows(0)("UP_FILE_NM")).Trim
                             lblFilePath.Text = CStr(dsChobo.Tables(0).Rows(0)("DW_FILE_NM")).Trim
                             lblFilePath.Tag = strFileUrl
@@ -684,10 +684,10 @@ Partial Public Class OrderInputForm
 
                 ChangeVisible_cboDenkuList(m_Target.GENKAKE_FL)
                 Select Case m_Target.GENKAKE_FL
-                    Case Definitions.genmGenKakeFl.Cash
-                        m_nInitDenkuIdx = SlipMaster.FK07_GetDenkuIdx(m_DenkuJyu, "420")
+                    Case FKDef.genmGenKakeFl.Cash
+                        m_nInitDenkuIdx = FK07.FK07_GetDenkuIdx(m_DenkuJyu, "420")
                     Case Else
-                        m_nInitDenkuIdx = SlipMaster.FK07_GetDenkuIdx(m_DenkuJyu, "410")
+                        m_nInitDenkuIdx = FK07.FK07_GetDenkuIdx(m_DenkuJyu, "410")
                 End Select
 
 
@@ -703,7 +703,7 @@ Partial Public Class OrderInputForm
                     .Modified = False
                 End With
                 Select Case m_Target.TAX_PROC_FL
-                    Case Definitions.genmTaxProcFl.DenSoto, Definitions.genmTaxProcFl.DenMeisaiSoto
+                    Case FKDef.genmTaxProcFl.DenSoto, FKDef.genmTaxProcFl.DenMeisaiSoto
                         With lblZeiSum_Title
                             .Text = "外税計"
                             .Visible = True
@@ -713,7 +713,7 @@ Partial Public Class OrderInputForm
                             .SideButtons(0).Enabled = True
                             .Visible = True
                         End With
-                    Case Definitions.genmTaxProcFl.DenUti
+                    Case FKDef.genmTaxProcFl.DenUti
                         With lblZeiSum_Title
                             .Text = "内税計"
                             .Visible = True
@@ -737,8 +737,8 @@ Partial Public Class OrderInputForm
 
                 ' Per-rate totals are drawn only for tax-exclusive processing and only when tax
                 ' lines exist. Otherwise txtZeiSum keeps the zero set above.
-                If m_Target.TAX_PROC_FL = Definitions.genmTaxProcFl.DenSoto OrElse _
-                   m_Target.TAX_PROC_FL = Definitions.genmTaxProcFl.DenMeisaiSoto Then
+                If m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.DenSoto OrElse _
+                   m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.DenMeisaiSoto Then
 
                     If m_TaxLineOldData.Count > 0 Then
 
@@ -781,7 +781,7 @@ Partial Public Class OrderInputForm
                 If objGmnCntrl IsNot Nothing AndAlso objGmnCntrl.Enabled = True Then
                     objGmnCntrl.Focus()
                 Else
-                    FocusHelper.SetFocusToNextControl(Me, HeaderPanel, True, True, True)
+                    Com09.SetFocusToNextControl(Me, HeaderPanel, True, True, True)
                 End If
                 objGmnCntrl = Nothing
             Catch ex As Exception

@@ -4,7 +4,7 @@ Imports GrapeCity.Win.Editors
 Imports FarPoint.Win.Spread
 
 Partial Public Class OrderInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '画面の名前
 
@@ -110,7 +110,7 @@ Partial Public Class OrderInputForm
                     '伝票入力モードから得意先選択モード(追加)に遷移
                     SubChangeMode(MyMode.AddNew)
                     '取引No/見積Noにフォーカスを移す
-                    If m_Saiban.SAIBANHOU = Definitions.genmSaibanHou.Nyuryoku Then
+                    If m_Saiban.SAIBANHOU = FKDef.genmSaibanHou.Nyuryoku Then
                         ' With manual numbering the order number is typed first. Otherwise input
                         ' starts at the quotation number.
                         ctlFoucus = OrderNoEditor
@@ -172,7 +172,7 @@ Partial Public Class OrderInputForm
                     ctlFoucus.Focus()
                 Else
                     'HeaderPanel内の使用可能なコントロールにフォーカスを移す
-                    FocusHelper.SetFocusToNextControl(Me, Me.HeaderPanel, True, True, True)
+                    Com09.SetFocusToNextControl(Me, Me.HeaderPanel, True, True, True)
                 End If
 
                 ctlFoucus = Nothing
@@ -287,7 +287,7 @@ Partial Public Class OrderInputForm
         ErrCheck_Add_1 = -255
         Dim intWRtn As Integer
 
-        Dim lstJyuHd As New List(Of OrderClass.OrderHeader)
+        Dim lstJyuHd As New List(Of CLS_D06_Jyu.gtypJyuHd)
 
         Dim typMit As CLS_D01_Mit.gtypMitHd
 
@@ -301,12 +301,12 @@ Partial Public Class OrderInputForm
             '----------------------------------------------
             ' 運用情報の取得
             '----------------------------------------------
-            Call SystemFlags.FK01_GetUnyoInfoComm(PO_ErrMsg)
+            Call FK01.FK01_GetUnyoInfoComm(PO_ErrMsg)
 
             '----------------------------------------------
             ' システム設定　採番方法の値で処理を分岐する
             '----------------------------------------------
-            If m_Saiban.SAIBANHOU = Definitions.genmSaibanHou.Nyuryoku Then
+            If m_Saiban.SAIBANHOU = FKDef.genmSaibanHou.Nyuryoku Then
                 '----------------------------------------------
                 '［手入力］
                 '----------------------------------------------
@@ -362,7 +362,7 @@ Partial Public Class OrderInputForm
                     Exit Function
                 End If
                 ' 得意先コードの存在チェック、情報セット、使用区分チェック
-                intWRtn = GetTokskStruct(txtTokskCd.Text, "", MasterDefinitions.defFindSiyoKbn.SiyoOn)
+                intWRtn = GetTokskStruct(txtTokskCd.Text, "", MstDef.defFindSiyoKbn.SiyoOn)
                 If intWRtn <> 0 Then
                     PO_FocusCtl = txtTokskCd
                     If intWRtn = 15 Then
@@ -377,7 +377,7 @@ Partial Public Class OrderInputForm
 
                 ' The usage check comes after the code is displayed, so the rejected customer
                 ' stays visible.
-                If m_Toksk.SIYO_KBN <> Definitions.genmSiyoKbn.SiyoOn Then
+                If m_Toksk.SIYO_KBN <> FKDef.genmSiyoKbn.SiyoOn Then
                     PO_ErrMsg = "指定されたデータは、得意先の使用区分が「使用する」に設定されていないため、新規伝票を作成できません。" & vbNewLine _
                         & "得意先登録で使用区分の設定を変更して下さい。"
                     Exit Function
@@ -403,7 +403,7 @@ Partial Public Class OrderInputForm
                 End If
 
                 ' Only quotations still in the Mitumori state can be turned into an order.
-                If typMit.MIT_STATE <> Definitions.genmMitState.Mitumori Then
+                If typMit.MIT_STATE <> FKDef.genmMitState.Mitumori Then
                     PO_FocusCtl = txtMitNo
                     PO_ErrMsg = "入力された見積Noは状況が「見積」になっていません。"
                     Exit Function
@@ -414,7 +414,7 @@ Partial Public Class OrderInputForm
                 '----------------------------------------------
                 ' 対象得意先情報の取得
                 '----------------------------------------------
-                intWRtn = GetTokskStruct(typMit.TOKSK_CD, "", MasterDefinitions.defFindSiyoKbn.SiyoOn)
+                intWRtn = GetTokskStruct(typMit.TOKSK_CD, "", MstDef.defFindSiyoKbn.SiyoOn)
                 If intWRtn <> 0 Then
                     ' Focus goes to the customer code even though the code was read from the
                     ' quotation.
@@ -431,7 +431,7 @@ Partial Public Class OrderInputForm
                 txtTokskCd.Text = Trim$(m_Toksk.CD)
                 txtTokskCd.Modified = False
 
-                If m_Toksk.SIYO_KBN <> Definitions.genmSiyoKbn.SiyoOn Then
+                If m_Toksk.SIYO_KBN <> FKDef.genmSiyoKbn.SiyoOn Then
                     PO_ErrMsg = "指定されたデータは、得意先の使用区分が「使用する」に設定されていないため、新規伝票を作成できません。" & vbNewLine _
                         & "得意先登録で使用区分の設定を変更して下さい。"
                     Exit Function
@@ -460,19 +460,19 @@ Partial Public Class OrderInputForm
                 .TKA_SYURUI = m_Toksk.TKA_SYURUI
                 .TKA_KAKE_RATE = m_Toksk.TKA_KAKE_RATE
                 ' 消費税処理区分
-                If m_Target.TAX_PROC_FL = Definitions.genmTaxProcFl.DenUti Then
-                    .ZeiType = UnitPriceCalculator.FK08ZeiType.Komi
+                If m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.DenUti Then
+                    .ZeiType = FK08.FK08ZeiType.Komi
                 Else
-                    .ZeiType = UnitPriceCalculator.FK08ZeiType.Nuki
+                    .ZeiType = FK08.FK08ZeiType.Nuki
                 End If
                 ' 端数処理
                 .TAX_HSU_FL = m_Toksk.TAX_HSU_FL
                 .KNG_HSU_FL = m_Toksk.KNG_HSU_FL
                 ' 特販単価区分
-                .TOKHIN_TANKA_KBN = SystemFlags.gunyTOKHIN_TANKA_KBN
+                .TOKHIN_TANKA_KBN = FK01.gunyTOKHIN_TANKA_KBN
 
                 '前回単価を使用するか
-                .USE_LASTTANKA = SystemFlags.gkinoJYU_USE_LASTTANKA
+                .USE_LASTTANKA = FK01.gkinoJYU_USE_LASTTANKA
             End With
             ' 0 is returned only when this line is reached.
             ErrCheck_Add_1 = 0

@@ -1,10 +1,10 @@
 Option Strict On
 Option Explicit On
 
-Imports MiteRio.OrderClass
+Imports MiteRio.CLS_D06_Jyu
 
 Partial Public Class OrderInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '***20091011***START*************************************************
     '***20091011***END***************************************************
@@ -20,8 +20,8 @@ Partial Public Class OrderInputForm
     ''' <remarks></remarks>
     Private Function ErrCheck_Edit_1(ByRef PO_FocusCtl As Control, ByRef PO_ErrMsg As String _
                                      , Optional ByVal PI_IsQuickEdit As Boolean = False) As Integer
-        ' Stays -255 on every Exit Try and on any exception. Only reaching the end sets FK_OK, so
-        ' a record that loads but is locked by the checks below still returns FK_OK.
+        ' Stays -255 on every Exit Try and on any exception. Only reaching the end sets Com01Def.C_OK, so
+        ' a record that loads but is locked by the checks below still returns Com01Def.C_OK.
         Dim ret As Integer = -255
         Try
             PO_FocusCtl = Nothing
@@ -46,11 +46,11 @@ Partial Public Class OrderInputForm
             'GLOVIA WF ADD START
             Dim ret_read As Integer = _orderData.GetOneDenpyo(m_Target.JDATA_NO, m_JyuOld, PO_ErrMsg, False, Nothing)
             'GLOVIA WF ADD END
-            If ret_read <> FK_OK Then
+            If ret_read <> Com01Def.C_OK Then
                 PO_FocusCtl = OrderNoEditor
                 ' Only the not-found case gets a message here. Other failures keep whatever
                 ' message the read left in PO_ErrMsg.
-                If ret_read = FK_HAVENot_ERR Then
+                If ret_read = Com01Def.C_ERR_NODATA Then
                     If PI_IsQuickEdit = True Then
                         PO_ErrMsg = "指定された受注伝票は既に削除されています。" & vbCrLf _
                                     & "（受注データヘッダ　データNo[" & m_Target.JDATA_NO & "]）"
@@ -98,9 +98,9 @@ Partial Public Class OrderInputForm
                 ' The SIYO_KBN checks further down read m_Toksk, which is filled here. A customer
                 ' missing from the master aborts with focus on the quote number box.
                 ret_read = GetTokskStruct(m_JyuNew.TOKSK_CD, m_JyuNew.SEQSK_CD, defFindSiyoKbn.All)
-                If ret_read <> FK_OK Then
+                If ret_read <> Com01Def.C_OK Then
                     PO_FocusCtl = txtMitNo
-                    If ret_read = FK_HAVENot_ERR Then
+                    If ret_read = Com01Def.C_ERR_NODATA Then
                         PO_ErrMsg = "システムエラーです。" & vbCrLf & vbCrLf _
                                     & "指定伝票の得意先コード（" & m_JyuNew.TOKSK_CD & "）が得意先マスタから削除されているため、" & vbCrLf _
                                     & "処理を続行できません"
@@ -154,9 +154,9 @@ Partial Public Class OrderInputForm
                     ' Only per-slip tax-inclusive pricing counts as tax-included. Every other
                     ' setting, including non-taxable, prices tax-excluded.
                     If m_Target.TAX_PROC_FL = genmTaxProcFl.DenUti Then
-                        .ZeiType = UnitPriceCalculator.FK08ZeiType.Komi
+                        .ZeiType = FK08.FK08ZeiType.Komi
                     Else
-                        .ZeiType = UnitPriceCalculator.FK08ZeiType.Nuki
+                        .ZeiType = FK08.FK08ZeiType.Nuki
                     End If
 
                     .TAX_HSU_FL = m_Toksk.TAX_HSU_FL
@@ -177,7 +177,7 @@ Partial Public Class OrderInputForm
 
                 '課税情報を読み込み=========================================================================================================
                 ret_read = PullOutTaxInfoFromBdList(PO_ErrMsg)
-                If ret_read <> FK_OK Then
+                If ret_read <> Com01Def.C_OK Then
                     PO_FocusCtl = txtMitNo
                     Exit Try
                 End If
@@ -192,7 +192,7 @@ Partial Public Class OrderInputForm
             ' This runs before the per-line scans below. A failure aborts with focus on the quote
             ' number box.
             ret_read = CalcSyukkaSurByJMeiSeq(PO_ErrMsg)
-            If ret_read <> FK_OK Then
+            If ret_read <> Com01Def.C_OK Then
                 PO_FocusCtl = txtMitNo
                 Exit Try
             End If
@@ -241,13 +241,13 @@ Partial Public Class OrderInputForm
                 End If
             Next
 
-            ' FK_OK means linked sales slips exist. FK_HAVENot_ERR means there are none and
+            ' Com01Def.C_OK means linked sales slips exist. Com01Def.C_ERR_NODATA means there are none and
             ' loading continues. Any other result aborts.
             ret_read = Seek_D11_URI_HD_and_D12_URI_BD(m_JyuNew.JDATA_NO, PO_ErrMsg)
             Select Case ret_read
-                Case FK_OK
+                Case Com01Def.C_OK
                     m_KanrenExist.UriHdBd = True
-                Case FK_HAVENot_ERR
+                Case Com01Def.C_ERR_NODATA
                 Case Else
                     PO_FocusCtl = txtMitNo
                     Exit Try
@@ -255,12 +255,12 @@ Partial Public Class OrderInputForm
 
             'が入出庫処理済み（D41_NYUSYU_HD and D42_NYUSYU_BD）の有無をチェック
             ret_read = Seek_D41_NYUSYU_HD_and_D42_NYUSYU_BD(m_JyuNew.JDATA_NO, PO_ErrMsg)
-            ' FK_OK means linked stock in/out records exist. FK_HAVENot_ERR means there are none.
+            ' Com01Def.C_OK means linked stock in/out records exist. Com01Def.C_ERR_NODATA means there are none.
             ' Any other result aborts.
             Select Case ret_read
-                Case FK_OK
+                Case Com01Def.C_OK
                     m_KanrenExist.NskHdBd = True
-                Case FK_HAVENot_ERR
+                Case Com01Def.C_ERR_NODATA
                 Case Else
                     PO_FocusCtl = txtMitNo
                     Exit Try
@@ -492,7 +492,7 @@ Partial Public Class OrderInputForm
 
             End Select
 
-            ret = FK_OK
+            ret = Com01Def.C_OK
 
         Catch ex As Exception
 

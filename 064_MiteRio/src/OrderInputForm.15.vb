@@ -1,10 +1,10 @@
-Imports MiteRio.Definitions
-Imports MiteRio.SystemFlags
-Imports MiteRio.SlipMaster
-Imports MiteRio.TaxRateModule
+Imports MiteRio.FKDef
+Imports MiteRio.FK01
+Imports MiteRio.FK07
+Imports MiteRio.MDL_FK14
 
 Partial Public Class OrderInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "定数定義"
 
@@ -148,7 +148,7 @@ Partial Public Class OrderInputForm
     '          : In/Out PIO_PrmData：受注データ
     '戻り値    : 0:正常終了, -255:エラー
     '=========================================================================================
-    Private Function MakeJyuData_From_MitData(ByRef PI_MitData As CLS_D01_Mit.gtypMitHd, ByRef PO_JyuData As OrderClass.OrderHeader, ByRef PO_ErrMsg As String) As Integer
+    Private Function MakeJyuData_From_MitData(ByRef PI_MitData As CLS_D01_Mit.gtypMitHd, ByRef PO_JyuData As CLS_D06_Jyu.gtypJyuHd, ByRef PO_ErrMsg As String) As Integer
 
         Const subNmMakeJyuData_From_MitData = "受注データ編集処理（受注データ新規作成）"
 
@@ -160,7 +160,7 @@ Partial Public Class OrderInputForm
 
         ' One buffer is reused for every line. The Initialize call on each pass clears it; without
         ' it a 490 line, which sets only a few fields, would carry the previous line's values.
-        Dim MitBdData As New OrderClass.OrderDetail      '見積データの行データを格納した後に受注に設定する
+        Dim MitBdData As New CLS_D06_Jyu.gtypJyuBd      '見積データの行データを格納した後に受注に設定する
         Dim JyuDataNext_LineNo As Integer = 0
         Dim idxDenku As Integer                         '伝区データテーブルのindex
         Dim idxKazei As Integer                         '課税区分データテーブルのindex
@@ -237,7 +237,7 @@ Partial Public Class OrderInputForm
             For DataCount = 0 To PI_MitData.Bd.Count - 1
 
                 ' 消費税行, 売上(掛)、仕入(掛)の行
-                If PI_MitData.Bd(DataCount).LINE_NO >= SystemFlags.gunyTAX_LAST_LINE_NO Then
+                If PI_MitData.Bd(DataCount).LINE_NO >= FK01.gunyTAX_LAST_LINE_NO Then
                     Continue For
                 End If
 
@@ -517,9 +517,9 @@ Partial Public Class OrderInputForm
                         ' The cost amount is rounded to whole units. Example: JUR 12.5 at GENTANKA
                         ' 80 gives 1000; INSU 3 at 150.5 gives 451.5, which is then rounded to 0
                         ' decimals by the UpDown kind.
-                        MitBdData.GENKA = RoundingUtil.COM07_RoundDecimal(MitBdData.JUR * MitBdData.GENTANKA, 0, RoundingUtil.Com07_RoundKbn.UpDown, False)
+                        MitBdData.GENKA = Com07.COM07_RoundDecimal(MitBdData.JUR * MitBdData.GENTANKA, 0, Com07.Com07_RoundKbn.UpDown, False)
                     Else
-                        MitBdData.GENKA = RoundingUtil.COM07_RoundDecimal(MitBdData.INSU * MitBdData.GENTANKA, 0, RoundingUtil.Com07_RoundKbn.UpDown, False)
+                        MitBdData.GENKA = Com07.COM07_RoundDecimal(MitBdData.INSU * MitBdData.GENTANKA, 0, Com07.Com07_RoundKbn.UpDown, False)
                     End If
 
                     ' 単価
@@ -593,7 +593,7 @@ Partial Public Class OrderInputForm
         PullOutTaxInfoFromBdList = -255
 
         ' 取得した配列を転記するためのレコードバッファ
-        Dim BlankBD As New OrderClass.OrderDetail
+        Dim BlankBD As New CLS_D06_Jyu.gtypJyuBd
 
         ' 行添え字
         Dim idxBdLines As Integer
@@ -621,7 +621,7 @@ Partial Public Class OrderInputForm
                 ' the edits reach the list whether OrderDetail is a value or a reference type.
                 BlankBD = m_JyuNew.Bd(intRow)
 
-                If BlankBD.LINE_NO >= SystemFlags.gunyTAX_LAST_LINE_NO Then    ' 消費税行
+                If BlankBD.LINE_NO >= FK01.gunyTAX_LAST_LINE_NO Then    ' 消費税行
 
                     ' Tax records are only noted by JMEI_SEQ here. Removing them inside this loop
                     ' would shift the indexes it walks.
@@ -672,12 +672,12 @@ Partial Public Class OrderInputForm
                 Dim j As Integer
 
                 Dim indexNo As Integer
-                Dim BdData As New OrderClass.OrderDetail
+                Dim BdData As New CLS_D06_Jyu.gtypJyuBd
 
                 For i As Integer = 0 To arrDeletedLineNo.Count - 1
                     For j = m_JyuNew.Bd.Count - 1 To 0 Step -1
 
-                        BdData = New OrderClass.OrderDetail
+                        BdData = New CLS_D06_Jyu.gtypJyuBd
                         BdData = m_JyuNew.Bd(j)
 
                         If BdData.JMEI_SEQ = arrDeletedLineNo(i) Then

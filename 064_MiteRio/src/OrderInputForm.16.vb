@@ -1,11 +1,11 @@
 Option Strict Off
 Option Explicit On
 
-Imports MiteRio.OrderClass
+Imports MiteRio.CLS_D06_Jyu
 Imports MiteRio.CLS_M32_Toksk
 
 Partial Public Class OrderInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' Returns 0 on success. It returns -255 on any early exit or exception, because the result is
@@ -17,7 +17,7 @@ Partial Public Class OrderInputForm
         Dim blnSetNounyusakiFlg As Boolean = False
 
         ReplaceHdFields_ForTokskChanging = -255
-        Dim rtnNounyu As ItemSearch.gtypNounyu_Rec = New ItemSearch.gtypNounyu_Rec()
+        Dim rtnNounyu As FK02.gtypNounyu_Rec = New FK02.gtypNounyu_Rec()
 
         Try
 
@@ -34,7 +34,7 @@ Partial Public Class OrderInputForm
                 ' In login input mode the logged-in user stays the person in charge even when the
                 ' customer changes. Otherwise the customer's sales representative replaces the
                 ' person in charge.
-                If gunyINP_TAN_KBN = Definitions.genmInpTanKbn.Login Then
+                If gunyINP_TAN_KBN = FKDef.genmInpTanKbn.Login Then
                     '入力担当はログインマンにする
                     .TAN_CD = gstrInpMan
                 Else
@@ -43,12 +43,12 @@ Partial Public Class OrderInputForm
                 End If
                 ' A failed staff lookup leaves every field assigned above already changed on
                 ' m_JyuNew.
-                If ItemSearch.FK02_Search_Tanto(.TAN_CD, False, ItemSearch.UsageFlag.SiyoAll, "", "") < 0 Then
+                If FK02.FK02_Search_Tanto(.TAN_CD, False, FK02.FK02Siyokbn.SiyoAll, "", "") < 0 Then
                     Exit Function
                 End If
-                ' The lookup result is read from the shared ItemSearch.gusrFK02_Tanto, so this
+                ' The lookup result is read from the shared FK02.gusrFK02_Tanto, so this
                 ' must come straight after the search call.
-                m_Tanto = ItemSearch.gusrFK02_Tanto
+                m_Tanto = FK02.gusrFK02_Tanto
                 .TAN_RM = m_Tanto.TAN_RM
                 .BUKA_CD = m_Tanto.BUKA_CD
                 .JIGYOU_CD = m_Tanto.JIGYOU_CD
@@ -137,13 +137,13 @@ ExitProc:
     ''' </summary>
     Private Function ReplaceDenku_ForGenkakeFlChanging(ByRef PO_ErrMsg As String) As Integer
 
-        Dim otyp As OrderDetail
+        Dim otyp As CLS_D06_Jyu.gtypJyuBd
         Dim blnKaki As Boolean
         Dim idx As Integer
 
         ReplaceDenku_ForGenkakeFlChanging = -255
 
-        otyp = New OrderDetail
+        otyp = New CLS_D06_Jyu.gtypJyuBd
 
         Try
 
@@ -162,19 +162,19 @@ ExitProc:
                         Case "410", "420"   '手形/現金
                             ' For example, "410" or "420" becomes "420" for cash and "410" for
                             ' anything else.
-                            If m_Target.GENKAKE_FL = Definitions.genmGenKakeFl.Cash Then
+                            If m_Target.GENKAKE_FL = FKDef.genmGenKakeFl.Cash Then
                                 otyp.DENKU_CD = "420"
                             Else
                                 otyp.DENKU_CD = "410"
                             End If
                         Case "412", "422"   '掛/現金掛
-                            If m_Target.GENKAKE_FL = Definitions.genmGenKakeFl.Cash Then
+                            If m_Target.GENKAKE_FL = FKDef.genmGenKakeFl.Cash Then
                                 otyp.DENKU_CD = "422"
                             Else
                                 otyp.DENKU_CD = "412"
                             End If
                         Case "413", "423"   '取手形/現金取手形
-                            If m_Target.GENKAKE_FL = Definitions.genmGenKakeFl.Cash Then
+                            If m_Target.GENKAKE_FL = FKDef.genmGenKakeFl.Cash Then
                                 otyp.DENKU_CD = "423"
                             Else
                                 otyp.DENKU_CD = "413"
@@ -184,7 +184,7 @@ ExitProc:
                         Case "490"          '合計逆処理
                             '何もしない
                         Case "961", "971"   '請求業務・字面用
-                            If m_Target.GENKAKE_FL = Definitions.genmGenKakeFl.Cash Then
+                            If m_Target.GENKAKE_FL = FKDef.genmGenKakeFl.Cash Then
                                 otyp.DENKU_CD = "971"
                             Else
                                 otyp.DENKU_CD = "961"
@@ -203,7 +203,7 @@ ExitProc:
                     If blnKaki = False Then
                         ' Every resulting code must exist in m_DenkuJyu, or the whole function
                         ' returns -255.
-                        idx = SlipMaster.FK07_GetDenkuIdx(m_DenkuJyu, otyp.DENKU_CD)
+                        idx = FK07.FK07_GetDenkuIdx(m_DenkuJyu, otyp.DENKU_CD)
                         If idx = -1 Then
                             PO_ErrMsg = "システムエラーです。" + vbCrLf +
                                     "伝区マスタに伝区コード＝" + otyp.DENKU_CD + "のレコードがありません。"
@@ -238,7 +238,7 @@ ExitProc:
     ''' </summary>
     Private Function ReCalcKinFields_ForTaxProcFlChanging(ByRef PO_ErrMsg As String) As Integer
 
-        Dim otyp As OrderDetail
+        Dim otyp As CLS_D06_Jyu.gtypJyuBd
         Dim intDelLineNoList As List(Of Integer)
         Dim sTekiyoYmd As String
         Dim newTanka As Decimal
@@ -246,7 +246,7 @@ ExitProc:
 
         ReCalcKinFields_ForTaxProcFlChanging = -255
 
-        otyp = New OrderDetail
+        otyp = New CLS_D06_Jyu.gtypJyuBd
         intDelLineNoList = New List(Of Integer)
         newTanka = 0
 
@@ -264,7 +264,7 @@ ExitProc:
                     otyp.JMEI_SEQ = 0
 
                     '出荷リンク用管理項目クリア
-                    otyp.SYUKKA_FL = Definitions.genmSyukkaFl.Mi
+                    otyp.SYUKKA_FL = FKDef.genmSyukkaFl.Mi
                     otyp.MDATA_NO = 0
                     otyp.MIT_NO = ""
                     otyp.MMEI_SEQ_for_JyuSumiFlUpd = 0
@@ -303,22 +303,22 @@ ExitProc:
                         End If
 
                         '税率取得
-                        otyp.ZEIRIT = TaxRateModule.FK14_GetZeirit(m_KazeiAll, otyp.KAZEI_CD, sTekiyoYmd)
+                        otyp.ZEIRIT = MDL_FK14.FK14_GetZeirit(m_KazeiAll, otyp.KAZEI_CD, sTekiyoYmd)
 
                         '単価計算（伝票区分が内税から内税以外、外税以外から内税に変わった場合）
-                        If MDL_Main.g_CopySetting.Old_TAX_PROC_FL = Definitions.genmTaxProcFl.DenUti AndAlso
-                           m_Target.TAX_PROC_FL <> Definitions.genmTaxProcFl.DenUti Then
+                        If MDL_Main.g_CopySetting.Old_TAX_PROC_FL = FKDef.genmTaxProcFl.DenUti AndAlso
+                           m_Target.TAX_PROC_FL <> FKDef.genmTaxProcFl.DenUti Then
                             '内税から内税以外の場合
                             Call COM07_CalcZeiOff(otyp.TANKA, otyp.ZEIRIT,
-                                          RoundingUtil.Com07_Zeikbn.Uti,
+                                          Com07.Com07_Zeikbn.Uti,
                                           m_Toksk.TAX_HSU_FL,
                                           newTanka, newZei)
                             otyp.TANKA = newTanka
-                        ElseIf MDL_Main.g_CopySetting.Old_TAX_PROC_FL <> Definitions.genmTaxProcFl.DenUti AndAlso
-                               m_Target.TAX_PROC_FL = Definitions.genmTaxProcFl.DenUti Then
+                        ElseIf MDL_Main.g_CopySetting.Old_TAX_PROC_FL <> FKDef.genmTaxProcFl.DenUti AndAlso
+                               m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.DenUti Then
                             '内税以外から内税の場合
                             Call COM07_CalcZeiOff(otyp.TANKA, otyp.ZEIRIT,
-                                          RoundingUtil.Com07_Zeikbn.Soto,
+                                          Com07.Com07_Zeikbn.Soto,
                                           m_Toksk.TAX_HSU_FL,
                                           newTanka, newZei)
                             otyp.TANKA = newTanka + newZei
@@ -347,7 +347,7 @@ ExitProc:
                         otyp.IKKATUZEI = 0
 
                         '現金単価(標準)
-                        If m_Target.TAX_PROC_FL = Definitions.genmTaxProcFl.DenUti Then
+                        If m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.DenUti Then
                             Call AutoCalc_TankaUti(otyp.Hin_SUR_HGEN_TNK_NUKI, otyp.ZEIRIT, m_Toksk.KNG_HSU_FL, otyp.SurGenTnk_Standard)
                             Call AutoCalc_TankaUti(otyp.Hin_JUR_HGEN_TNK_NUKI, otyp.ZEIRIT, m_Toksk.KNG_HSU_FL, otyp.JurGenTnk_Standard)
                         Else
@@ -356,7 +356,7 @@ ExitProc:
                         End If
 
                         '在庫金額
-                        If m_Target.TAX_PROC_FL = Definitions.genmTaxProcFl.DenUti Then
+                        If m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.DenUti Then
                             Call AutoCalc_TankaUti(otyp.Hin_SUR_ZAI_TNK, otyp.ZEIRIT, m_Toksk.KNG_HSU_FL, otyp.SurZaikoTnk)
                             Call AutoCalc_TankaUti(otyp.Hin_JUR_ZAI_TNK, otyp.ZEIRIT, m_Toksk.KNG_HSU_FL, otyp.JurZaikoTnk)
                         Else
@@ -405,12 +405,12 @@ ExitProc:
     ''' </summary>
     Private Function PullOutTaxInfoFromBdList_ForCopyAdd(ByRef PO_ExistTaxLine As Boolean, ByRef PO_ErrMsg As String) As Integer
 
-        Dim otyp As OrderDetail
+        Dim otyp As CLS_D06_Jyu.gtypJyuBd
         Dim intDelLineNoList As List(Of Integer)
 
         PullOutTaxInfoFromBdList_ForCopyAdd = -255
 
-        otyp = New OrderDetail
+        otyp = New CLS_D06_Jyu.gtypJyuBd
         intDelLineNoList = New List(Of Integer)
 
         Try
@@ -429,7 +429,7 @@ ExitProc:
                     otyp.MDATA_NO = 0
                     otyp.MIT_NO = ""
                     otyp.MMEI_SEQ_for_JyuSumiFlUpd = 0
-                    otyp.SYUKKA_FL = Definitions.genmSyukkaFl.Mi
+                    otyp.SYUKKA_FL = FKDef.genmSyukkaFl.Mi
 
                     otyp.HDATA_NO = 0
                     otyp.HTU_NO = ""
@@ -453,7 +453,7 @@ ExitProc:
                     If otyp.LINE_NO >= gunyTAX_LAST_LINE_NO Then
                         intDelLineNoList.Add(i)
                     Else
-                        If m_Target.TAX_PROC_FL = Definitions.genmTaxProcFl.DenUti Then
+                        If m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.DenUti Then
                             '伝票計算の場合
 
                             '現金単価(標準)
@@ -468,7 +468,7 @@ ExitProc:
                         End If
 
                         '在庫金額
-                        If m_Target.TAX_PROC_FL = Definitions.genmTaxProcFl.DenUti Then
+                        If m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.DenUti Then
                             '伝票計算の場合
 
                             '在庫単価
@@ -507,8 +507,8 @@ ExitProc:
                     ' their slip order. Entries are appended and never cleared here, so repeated
                     ' calls add to the list.
                     For i As Integer = intDelLineNoList.Count - 1 To 0 Step -1
-                        Dim otypTax As OrderDetail
-                        otypTax = New OrderDetail
+                        Dim otypTax As CLS_D06_Jyu.gtypJyuBd
+                        otypTax = New CLS_D06_Jyu.gtypJyuBd
                         otypTax = .Bd.Item(intDelLineNoList.Item(i))
                         m_TaxLineOldData.Add(otypTax)
                         .Bd.RemoveAt(intDelLineNoList.Item(i))
@@ -517,7 +517,7 @@ ExitProc:
 
                 ' Only slip-level tax (DenUti) needs a footer tax. Inclusive and exclusive lines
                 ' already carry their own tax from AutoCalc_LineZei.
-                If m_Target.TAX_PROC_FL = Definitions.genmTaxProcFl.DenUti Then
+                If m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.DenUti Then
                     '伝票計算の場合、フッター消費税計算
                     Call CalcDenpyoZei(False)
                 End If
@@ -673,7 +673,7 @@ ExitProc:
     ''' PO_ErrMsg set.
     ''' </summary>
     Private Function GetNounyusaki_HindoMax(ByVal PI_TokskCd As String,
-                                            ByRef PO_Nounyu As ItemSearch.gtypNounyu_Rec, ByRef PO_ErrMsg As String) As Integer
+                                            ByRef PO_Nounyu As FK02.gtypNounyu_Rec, ByRef PO_ErrMsg As String) As Integer
 
         'PO_ErrMsgがセットされているときエラー
 

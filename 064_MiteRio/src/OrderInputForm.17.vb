@@ -6,7 +6,7 @@ Imports FarPoint.Win.Spread.CellType
 Imports FarPoint.Win
 
 Partial Public Class OrderInputForm
-	Inherits CommonFormBase
+	Inherits FRM_COM01_001
 
 #Region "発注取外データから呼び出された時の検索処理"
 
@@ -38,10 +38,10 @@ Partial Public Class OrderInputForm
 			strSQL = strSQL + "  HB.JDATA_NO = " & PI_JDataNo & ") AND "
 			' Doubling single quotes keeps the company code inside the string literal. The order
 			' number is an Integer, so it is appended without quotes.
-			strSQL = strSQL + " HH.KAISYA_CD = '" & Replace(SystemFlags.gstrKaiCd, "'", "''") & "' "
+			strSQL = strSQL + " HH.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
 			objDs = New DataSet
-			enmRtn = SystemFlags.gcnnMain.ExecuteAdapter(strSQL, objDs, "")
+			enmRtn = FK01.gcnnMain.ExecuteAdapter(strSQL, objDs, "")
 			' A result of Com01Err.Inv is returned as 15 with no message. Any other non-zero
 			' result sets a message but leaves -255.
 			If enmRtn <> 0 Then
@@ -107,10 +107,10 @@ Partial Public Class OrderInputForm
 			strSQL = strSQL + " D21_HTU_HD AS HH "
 			strSQL = strSQL + "WHERE "
 			strSQL = strSQL + " HH.HDATA_NO = " & PI_HDataNo & " AND "
-			strSQL = strSQL + " HH.KAISYA_CD = '" & Replace(SystemFlags.gstrKaiCd, "'", "''") & "' "
+			strSQL = strSQL + " HH.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
 			objDs = New DataSet
-			enmRtn = SystemFlags.gcnnMain.ExecuteAdapter(strSQL, objDs, "")
+			enmRtn = FK01.gcnnMain.ExecuteAdapter(strSQL, objDs, "")
 			If enmRtn <> 0 Then
 				If enmRtn = Com01Def.Com01Err.Inv Then
 					Seek_D21_HTU_HD_2 = 15
@@ -167,10 +167,10 @@ Partial Public Class OrderInputForm
 			strSQL = strSQL + "WHERE "
 			strSQL = strSQL + " (UH.JDATA_NO = " & PI_JDataNo & " OR "
 			strSQL = strSQL + "  UB.JDATA_NO = " & PI_JDataNo & ") AND "
-			strSQL = strSQL + " UH.KAISYA_CD = '" & Replace(SystemFlags.gstrKaiCd, "'", "''") & "' "
+			strSQL = strSQL + " UH.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
 			objDs = New DataSet
-			enmRtn = SystemFlags.gcnnMain.ExecuteAdapter(strSQL, objDs, "")
+			enmRtn = FK01.gcnnMain.ExecuteAdapter(strSQL, objDs, "")
 			If enmRtn <> 0 Then
 				If enmRtn = Com01Def.Com01Err.Inv Then
 					Seek_D11_URI_HD_and_D12_URI_BD = 15
@@ -227,10 +227,10 @@ Partial Public Class OrderInputForm
 			strSQL = strSQL + "WHERE "
 			strSQL = strSQL + " (SH.JDATA_NO = " & PI_JDataNo & " OR "
 			strSQL = strSQL + "  SB.JDATA_NO = " & PI_JDataNo & ") AND "
-			strSQL = strSQL + " SH.KAISYA_CD = '" & Replace(SystemFlags.gstrKaiCd, "'", "''") & "' "
+			strSQL = strSQL + " SH.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
 			objDs = New DataSet
-			enmRtn = SystemFlags.gcnnMain.ExecuteAdapter(strSQL, objDs, "")
+			enmRtn = FK01.gcnnMain.ExecuteAdapter(strSQL, objDs, "")
 			If enmRtn <> 0 Then
 				If enmRtn = Com01Def.Com01Err.Inv Then
 					Seek_D31_SIR_HD_and_D32_SIR_BD = 15
@@ -286,10 +286,10 @@ Partial Public Class OrderInputForm
 			strSQL = strSQL + "   NSH.DATA_NO = NSB.DATA_NO) "
 			strSQL = strSQL + "WHERE "
 			strSQL = strSQL + " NSB.JDATA_NO = " & PI_JDataNo & " AND "
-			strSQL = strSQL + " NSH.KAISYA_CD = '" & Replace(SystemFlags.gstrKaiCd, "'", "''") & "' "
+			strSQL = strSQL + " NSH.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
 			objDs = New DataSet
-			enmRtn = SystemFlags.gcnnMain.ExecuteAdapter(strSQL, objDs, "")
+			enmRtn = FK01.gcnnMain.ExecuteAdapter(strSQL, objDs, "")
 			If enmRtn <> 0 Then
 				If enmRtn = Com01Def.Com01Err.Inv Then
 					Seek_D41_NYUSYU_HD_and_D42_NYUSYU_BD = 15
@@ -343,10 +343,10 @@ Partial Public Class OrderInputForm
 			strSQL = strSQL + "   UH.DATA_NO = UB.DATA_NO) "
 			strSQL = strSQL + "WHERE "
 			strSQL = strSQL + " UB.JDATA_NO = " & PI_JDataNo & " AND "
-			strSQL = strSQL + " UH.KAISYA_CD = '" & Replace(SystemFlags.gstrKaiCd, "'", "''") & "' "
+			strSQL = strSQL + " UH.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
 			objDs = New DataSet
-			enmRtn = SystemFlags.gcnnMain.ExecuteAdapter(strSQL, objDs, "")
+			enmRtn = FK01.gcnnMain.ExecuteAdapter(strSQL, objDs, "")
 			If enmRtn <> 0 Then
 				If enmRtn = Com01Def.Com01Err.Inv Then
 					Seek_D11URI_HD_and_D12URI_BD_BD = 15
@@ -445,12 +445,12 @@ Partial Public Class OrderInputForm
 			End Select
 
 			If FK11.GetRuikeiSum(PI_SoukoCd, PI_HinCd, PI_Sunpou1, PI_Sunpou2, PI_Sunpou3, PI_Sunpou4,
-									SystemFlags.gunyZAIKO_KAISI_YMD, strMeisaiNoukiYmd, typRuikeiSum_Gen, PO_ErrMsg, "", 0, True, True, "", 0) < 0 Then
+									FK01.gunyZAIKO_KAISI_YMD, strMeisaiNoukiYmd, typRuikeiSum_Gen, PO_ErrMsg, "", 0, True, True, "", 0) < 0 Then
 				Exit Function
 			End If
 
 			If FK11.GetRuikeiSum_Moto(PI_SoukoCd, PI_HinCd, PI_Sunpou1, PI_Sunpou2, PI_Sunpou3, PI_Sunpou4,
-									SystemFlags.gunyZAIKO_KAISI_YMD, strMeisaiNoukiYmd, typRuikeiSum_Moto, PO_ErrMsg, "", 0) < 0 Then
+									FK01.gunyZAIKO_KAISI_YMD, strMeisaiNoukiYmd, typRuikeiSum_Moto, PO_ErrMsg, "", 0) < 0 Then
 				Exit Function
 			End If
 
@@ -481,7 +481,7 @@ Partial Public Class OrderInputForm
 			' Open purchase orders count only when the usable-stock setting is Yes. For example, a
 			' base of 100, open purchase orders of 30 and open orders of 40 give 90 with the
 			' setting on and 60 with it off. The result can be negative.
-			If SystemFlags.gunyYUKOUZAIKO_KBN = Definitions.genmYukoZaikoKbn.Yes Then
+			If FK01.gunyYUKOUZAIKO_KBN = FKDef.genmYukoZaikoKbn.Yes Then
 				PO_GenZaiko.YukoSur = typRuikeiSum_Moto.SUR + decNyukoHtuSur - decSyukoJyuSur
 				PO_GenZaiko.YukoJur = typRuikeiSum_Moto.JUR + decNyukoHtuJur - decSyukoJyuJur
 			Else

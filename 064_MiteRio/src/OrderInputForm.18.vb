@@ -3,7 +3,7 @@ Imports FarPoint.Win.Spread.CellType
 Imports FarPoint.CalcEngine
 
 Partial Public Class OrderInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "変数定義"
 #End Region
@@ -20,7 +20,7 @@ Partial Public Class OrderInputForm
         Dim i, MAX_ROW As Integer
         Dim blnDelFlg As Boolean
         Dim strSyukkaKbn As String
-        Dim intSyukkaFlg As Definitions.genmSyukkaFl
+        Dim intSyukkaFlg As FKDef.genmSyukkaFl
         Dim strSoukoCd, strHinCd As String
         Dim intMeiSeq As Integer
         Dim intJyuSur, intJyuJur, intUkeSur, intUkeJur, SumJyuSur, SumJyuJur As Decimal
@@ -104,7 +104,7 @@ Partial Public Class OrderInputForm
                         ' its warehouse and product equal the trimmed parameters, and its shipping
                         ' category is not listed below.
                         If Not blnDelFlg Then
-                            If intSyukkaFlg <> Definitions.genmSyukkaFl.All Then
+                            If intSyukkaFlg <> FKDef.genmSyukkaFl.All Then
                                 If strSoukoCd = PI_SoukoCd Then
                                     If strHinCd = PI_HinCd Then
                                         ' GetMeisaiJyuZanSur2 uses the same excluded categories,
@@ -258,7 +258,7 @@ Partial Public Class OrderInputForm
         Dim i, MAX_ROW As Integer
         Dim blnDelFlg As Boolean
         Dim strSyukkaKbn As String
-        Dim intSyukkaFlg As Definitions.genmSyukkaFl
+        Dim intSyukkaFlg As FKDef.genmSyukkaFl
         Dim strSoukoCd, strHinCd As String
         Dim intMeiSeq As Integer
         Dim intJyuSur, intJyuJur, intUkeSur, intUkeJur, SumJyuSur, SumJyuJur, SumUriSur, SumUriJur As Decimal
@@ -295,7 +295,7 @@ Partial Public Class OrderInputForm
                         SumUriSur = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(13).Dan, .Fld(13).Retu)
                         SumUriJur = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(16).Dan, .Fld(16).Retu)
                         If Not blnDelFlg Then
-                            If intSyukkaFlg <> Definitions.genmSyukkaFl.All Then
+                            If intSyukkaFlg <> FKDef.genmSyukkaFl.All Then
                                 If strSoukoCd = PI_SoukoCd Then
                                     If strHinCd = PI_HinCd Then
                                         If strSyukkaKbn <> "412" AndAlso strSyukkaKbn <> "422" AndAlso strSyukkaKbn <> "490" Then

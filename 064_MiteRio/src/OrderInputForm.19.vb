@@ -4,7 +4,7 @@ Imports GrapeCity.Win.Editors
 Imports FarPoint.Win
 
 Partial Public Class OrderInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "共通関数"
 
@@ -18,7 +18,7 @@ Partial Public Class OrderInputForm
     Private Function ShowZaikoBox( _
                                  ByVal PI_FirstRow As Integer, _
                                  ByVal PI_CanSelect As Boolean, _
-                                 ByRef PO_SelSouko As WarehouseData.gtypFK13SelData _
+                                 ByRef PO_SelSouko As FK13.gtypFK13SelData _
                                  ) As Integer
 
         ' Returns 0 when the lookup returns 0, 100 when it returns 100, and -255 otherwise.
@@ -28,8 +28,8 @@ Partial Public Class OrderInputForm
         Dim WwJigyou_CD As String = ""
         Dim WwSouko_CD As String = ""
         Dim WwKousin_Ymd As String = ""
-        Dim WwZaiko_KANRI_KBN As Definitions.genmSurKanriKbn = Definitions.genmSurKanriKbn.KanriSur
-        Dim typFK13ZaikoArg As WarehouseData.gtypFK13ZaikoArg = New WarehouseData.gtypFK13ZaikoArg
+        Dim WwZaiko_KANRI_KBN As FKDef.genmSurKanriKbn = FKDef.genmSurKanriKbn.KanriSur
+        Dim typFK13ZaikoArg As FK13.gtypFK13ZaikoArg = New FK13.gtypFK13ZaikoArg
         Dim WwKijyunYMD As String = ""
         Dim WwSunpou1 As Decimal
         Dim WwSunpou2 As Decimal
@@ -51,7 +51,7 @@ Partial Public Class OrderInputForm
                 WwSouko_CD = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(22).Dan, .Fld(22).Retu)
                 ' The line date is only read when this flag is on. Otherwise WwKousin_Ymd stays
                 ' empty and the base date falls back to the header fields.
-                If SystemFlags.gkinoJYU_USE_NOUKIMEISAI Then
+                If FK01.gkinoJYU_USE_NOUKIMEISAI Then
                     WwKousin_Ymd = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(24).Dan, .Fld(24).Retu)
                 End If
                 WwZaiko_KANRI_KBN = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(63).Dan, .Fld(63).Retu)
@@ -116,7 +116,7 @@ Partial Public Class OrderInputForm
             typFK13ZaikoArg.InitSel_SOUKO_CD = WwSouko_CD
             typFK13ZaikoArg.dtMainSpdInfo = WwDtToksk
 
-            ret = WarehouseData.ShowSansyo(Me, typFK13ZaikoArg, PO_SelSouko)
+            ret = FK13.ShowSansyo(Me, typFK13ZaikoArg, PO_SelSouko)
 
             ' 100 is passed back unchanged. Any other non-zero result ends as -255, with no
             ' message box unless a message was already set.
@@ -210,7 +210,7 @@ Partial Public Class OrderInputForm
                 .Width = 200
                 ' The subject column only shows when gunyUSE_KENMEI is set. Its value is still
                 ' filled in every row.
-                .Visible = CBool(SystemFlags.gunyUSE_KENMEI)
+                .Visible = CBool(FK01.gunyUSE_KENMEI)
             End With
             With typColStyles.Col_5
                 .Title = "得意先名１"
@@ -250,15 +250,15 @@ Partial Public Class OrderInputForm
                     WwRow.Fld_2 = PI_DataLst(ii).DEN_YMD
                     ' Only 8-character values are converted to the slash form. Empty values and
                     ' other lengths are shown as stored.
-                    If WwRow.Fld_2.Length = 8 Then WwRow.Fld_2 = DateFormatter.ToYMDFormat(WwRow.Fld_2, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD)
+                    If WwRow.Fld_2.Length = 8 Then WwRow.Fld_2 = Com06.ToYMDFormat(WwRow.Fld_2, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
 
                     ' States other than these three leave Fld_3 as Initialize set it.
                     Select Case PI_DataLst(ii).MIT_STATE
-                        Case Definitions.genmMitState.Mitumori
+                        Case FKDef.genmMitState.Mitumori
                             WwRow.Fld_3 = "見積"
-                        Case Definitions.genmMitState.Sittyu
+                        Case FKDef.genmMitState.Sittyu
                             WwRow.Fld_3 = "失注"
-                        Case Definitions.genmMitState.KariMitumori
+                        Case FKDef.genmMitState.KariMitumori
                             WwRow.Fld_3 = "仮見積"
                     End Select
 
@@ -297,7 +297,7 @@ Partial Public Class OrderInputForm
     '* [戻値]     0：正常
     '*         -255：エラー
     '********************************************************************************
-    Private Function ShowSansyoForJyuNo(ByVal PI_DataLst As List(Of OrderClass.OrderHeader), _
+    Private Function ShowSansyoForJyuNo(ByVal PI_DataLst As List(Of CLS_D06_Jyu.gtypJyuHd), _
                                         ByRef PO_SelIdx As Integer _
                                         ) As Integer
 
@@ -341,7 +341,7 @@ Partial Public Class OrderInputForm
                 .Title = "件名"
                 .HAlign = FarPoint.Win.Spread.CellHorizontalAlignment.Left
                 .Width = 200
-                .Visible = CBool(SystemFlags.gunyUSE_KENMEI)
+                .Visible = CBool(FK01.gunyUSE_KENMEI)
             End With
             With typColStyles.Col_4
                 .Title = "納期"
@@ -383,13 +383,13 @@ Partial Public Class OrderInputForm
                     WwRow.Fld_0 = CStr(PI_DataLst(ii).JDATA_NO)
                     WwRow.Fld_1 = PI_DataLst(ii).JYU_NO
                     WwRow.Fld_2 = PI_DataLst(ii).DEN_YMD
-                    If WwRow.Fld_2.Length = 8 Then WwRow.Fld_2 = DateFormatter.ToYMDFormat(WwRow.Fld_2, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD)
+                    If WwRow.Fld_2.Length = 8 Then WwRow.Fld_2 = Com06.ToYMDFormat(WwRow.Fld_2, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
 
                     WwRow.Fld_3 = PI_DataLst(ii).KENMEI
 
                     WwRow.Fld_4 = PI_DataLst(ii).NOUKI_YMD
                     ' The due date follows the same 8-character rule as the order date.
-                    If WwRow.Fld_4.Length = 8 Then WwRow.Fld_4 = DateFormatter.ToYMDFormat(WwRow.Fld_4, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD)
+                    If WwRow.Fld_4.Length = 8 Then WwRow.Fld_4 = Com06.ToYMDFormat(WwRow.Fld_4, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
 
                     WwRow.Fld_5 = PI_DataLst(ii).TOKSK_RM
                     WwRow.Fld_6 = PI_DataLst(ii).NOUNYU_NM1
@@ -419,7 +419,7 @@ Partial Public Class OrderInputForm
         Return -255
     End Function
 
-    Private Function GetTokskStruct(ByVal PI_TokskCd As String, ByVal PI_SeqskCd As String, Optional ByVal PI_FindSiyoKbn As MasterDefinitions.defFindSiyoKbn = MasterDefinitions.defFindSiyoKbn.SiyoOn) As Integer
+    Private Function GetTokskStruct(ByVal PI_TokskCd As String, ByVal PI_SeqskCd As String, Optional ByVal PI_FindSiyoKbn As MstDef.defFindSiyoKbn = MstDef.defFindSiyoKbn.SiyoOn) As Integer
 
         ' Loads the customer into m_Toksk and its billing customer into _sequenceCustomerInfo.
         ' Returns 0 on success, 15 when the customer lookup returns 15, and -255 otherwise.
@@ -461,7 +461,7 @@ Partial Public Class OrderInputForm
                 _sequenceCustomerInfo = m_clsToksk.OyaData
             Else
                 '上記以外の場合、指定されたコードの請求先を請求先とする
-                ret = m_clsToksk.GetOneToksk(PI_SeqskCd, WwErrMsg, MasterDefinitions.defFindSiyoKbn.All)
+                ret = m_clsToksk.GetOneToksk(PI_SeqskCd, WwErrMsg, MstDef.defFindSiyoKbn.All)
                 ' The billing lookup uses All, so it is not limited by PI_FindSiyoKbn. A 15 here
                 ' gets a fixed message and ends as -255 instead of being returned.
                 If ret = 0 Then

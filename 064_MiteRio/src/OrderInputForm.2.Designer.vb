@@ -1,5 +1,5 @@
 Partial Class OrderInputForm
-    Inherits MiteRio.CommonFormBase
+    Inherits MiteRio.FRM_COM01_001
 
 
     Friend WithEvents Ani_ProgressRev1 As MiteRio.Ani_ProgressRev

@@ -2,7 +2,7 @@ Imports System.ComponentModel
 Imports FarPoint.Win.Spread.CellType
 Imports GrapeCity.Win.Editors
 Partial Public Class OrderInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '   画面制御項目
     Private Const C_GAMEN_NAME As String = "受注入力"
@@ -33,16 +33,16 @@ Partial Public Class OrderInputForm
         ' Any failure while logging or writing the layout is ignored, so the close always goes
         ' ahead once past the confirmation.
         Try
-            SystemFlags.FK01_WriteOpeLog("終了", "")
-            FK03Jyu.EndSansyo()
+            FK01.FK01_WriteOpeLog("終了", "")
+            OrderLookup.EndSansyo()
 
             ' The window state is stored as its integer value, and position and size in pixels,
             ' all under a section named after the form.
-            IniFileHelper.Com05_IniSet(SystemFlags.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(CInt(Me.WindowState)))
-            IniFileHelper.Com05_IniSet(SystemFlags.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
-            IniFileHelper.Com05_IniSet(SystemFlags.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
-            IniFileHelper.Com05_IniSet(SystemFlags.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
-            IniFileHelper.Com05_IniSet(SystemFlags.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(CInt(Me.WindowState)))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
 
             ' Column widths are joined with a trailing comma. Three columns of 40, 120 and 80 give
             ' "40,120,80,", so whatever reads this must skip the empty last item.
@@ -51,13 +51,13 @@ Partial Public Class OrderInputForm
                 For i As Integer = 0 To DetailSpread.ActiveSheet.ColumnCount - 1
                     sWidth = sWidth & CStr(DetailSpread.ActiveSheet.Columns(i).Width) & ","
                 Next
-                IniFileHelper.Com05_IniSet(SystemFlags.gstrMyPgIniFullPath, Me.Name, "spdWidth", sWidth)
+                Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "spdWidth", sWidth)
             End If
 
             ' Zero means no calling window was recorded. Otherwise the caller is brought back to
             ' the front.
             If m_Yobidasimoto_Handle <> 0 Then
-                SystemFlags.FK01_FncToTopGamenEx(CType(m_Yobidasimoto_Handle, IntPtr), "")
+                FK01.FK01_FncToTopGamenEx(CType(m_Yobidasimoto_Handle, IntPtr), "")
             End If
         Catch ex As Exception
         End Try
@@ -159,11 +159,11 @@ Partial Public Class OrderInputForm
             chkDenchoUpload.KeyDown
         ' While a list is dropped down, Enter is left to the list. Otherwise Enter moves forward
         ' and Shift+Enter moves back.
-        If Not ControlDefaults.GetCustomControlIsDroppedDown(sender) Then
+        If Not CtlDef.GetCustomControlIsDroppedDown(sender) Then
             Select Case e.KeyCode
                 Case Keys.Enter
                     e.Handled = True
-                    FocusHelper.SetFocusToNextControl(Me, CType(sender, Control), Not e.Shift, CType(sender, Control).TabStop, True)
+                    Com09.SetFocusToNextControl(Me, CType(sender, Control), Not e.Shift, CType(sender, Control).TabStop, True)
             End Select
         End If
     End Sub
@@ -203,7 +203,7 @@ Partial Public Class OrderInputForm
     End Sub
 
     Private Sub cboUnEditableFirstBlank_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles cboEditor_Hinsyu.KeyDown
-        If Not ControlDefaults.GetCustomControlIsDroppedDown(sender) Then
+        If Not CtlDef.GetCustomControlIsDroppedDown(sender) Then
             Select Case e.KeyCode
                 Case Keys.Back, Keys.Delete
                     e.Handled = True
@@ -225,7 +225,7 @@ Partial Public Class OrderInputForm
     ''' focus.
     ''' </summary>
     Private Sub txtJyuNo_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles OrderNoEditor.KeyDown
-        Dim lst As New List(Of FK03Jyu.gtypFK03Jyu)
+        Dim lst As New List(Of OrderLookup.OrderRecord)
 
         Select Case e.KeyCode
             Case Keys.Enter
@@ -236,8 +236,8 @@ Partial Public Class OrderInputForm
                         ' still empty afterwards.
                         txtJyuNo_Validating(sender, Nothing)
                         If Trim(OrderNoEditor.Text) = "" Then
-                            Dim nRet As Integer = FK03Jyu.ShowSansyo(Me, lst, FK03Jyu.genmFK03InitialCond_SyukkaFl.Any, False, False, FK03Jyu.genmFK03JyuInitialCond_LogData.OutOfUse, False)
-                            SystemFlags.FK01_FncToTopGamen(Me.Handle, "")
+                            Dim nRet As Integer = OrderLookup.ShowSansyo(Me, lst, OrderLookup.genmFK03InitialCond_SyukkaFl.Any, False, False, OrderLookup.genmFK03JyuInitialCond_LogData.OutOfUse, False)
+                            FK01.FK01_FncToTopGamen(Me.Handle, "")
                             ' A return of 0 means a row was picked and lst(0) holds it.
                             If nRet = 0 Then
                                 With lst(0)
@@ -277,7 +277,7 @@ Partial Public Class OrderInputForm
                         End If
                     Case Else
                         e.Handled = True
-                        FocusHelper.SetFocusToNextControl(Me, CType(sender, Control), Not e.Shift, CType(sender, Control).TabStop, True)
+                        Com09.SetFocusToNextControl(Me, CType(sender, Control), Not e.Shift, CType(sender, Control).TabStop, True)
                 End Select
 
             Case Keys.Space, Keys.F4
@@ -285,8 +285,8 @@ Partial Public Class OrderInputForm
                 ' fields without changing mode.
                 If Not OrderNoEditor.ReadOnly Then
                     e.Handled = True
-                    Dim nRet As Integer = FK03Jyu.ShowSansyo(Me, lst, FK03Jyu.genmFK03InitialCond_SyukkaFl.Any, False, False, FK03Jyu.genmFK03JyuInitialCond_LogData.OutOfUse, False)
-                    SystemFlags.FK01_FncToTopGamen(Me.Handle, "")
+                    Dim nRet As Integer = OrderLookup.ShowSansyo(Me, lst, OrderLookup.genmFK03InitialCond_SyukkaFl.Any, False, False, OrderLookup.genmFK03JyuInitialCond_LogData.OutOfUse, False)
+                    FK01.FK01_FncToTopGamen(Me.Handle, "")
                     If nRet = 0 Then
                         OrderNoEditor.Text = lst(0).JYU_NO
                         OrderNoEditor.Modified = False
@@ -321,7 +321,7 @@ Partial Public Class OrderInputForm
     Private Sub txtJyuNo_Validating(ByVal sender As Object, ByVal e As CancelEventArgs) Handles OrderNoEditor.Validating
         Dim sMsg As String = ""
         Dim nRet As Integer
-        Dim lst As New List(Of OrderClass.OrderHeader)
+        Dim lst As New List(Of CLS_D06_Jyu.gtypJyuHd)
 
         ' Nothing is queried unless the text was changed by the user, so a value set in code with
         ' Modified cleared passes through.
@@ -411,7 +411,7 @@ Partial Public Class OrderInputForm
                 End If
                 If Not e.Handled Then
                     e.Handled = True
-                    FocusHelper.SetFocusToNextControl(Me, CType(sender, Control), Not e.Shift, CType(sender, Control).TabStop, True)
+                    Com09.SetFocusToNextControl(Me, CType(sender, Control), Not e.Shift, CType(sender, Control).TabStop, True)
                 End If
 
             Case Keys.Space, Keys.F4
@@ -419,8 +419,8 @@ Partial Public Class OrderInputForm
                     e.Handled = True
                     ' Use and view rights are combined with And, so the flag passed is True only
                     ' when both are granted.
-                    Dim nRet As Integer = FK03Mit.ShowSansyo(Me, lst, CType(130, FK03Mit.genmFK03MitStateBit), FK03Mit.genmFK03InitialCond_JyuRelayFl.Nasi, False, SystemFlags.FK01_Kengen_CanUse(m_nKyokaKbn_MitDsp) And SystemFlags.FK01_Kengen_CanSyokai(m_nKyokaKbn_MitDsp), FK03Mit.genmFK03MitInitialCond_LogData.OutOfUse, CType(144, FK03Mit.genmFK03MitApprovalStateBit))
-                    SystemFlags.FK01_FncToTopGamen(Me.Handle, "")
+                    Dim nRet As Integer = FK03Mit.ShowSansyo(Me, lst, CType(130, FK03Mit.genmFK03MitStateBit), FK03Mit.genmFK03InitialCond_JyuRelayFl.Nasi, False, FK01.FK01_Kengen_CanUse(m_nKyokaKbn_MitDsp) And FK01.FK01_Kengen_CanSyokai(m_nKyokaKbn_MitDsp), FK03Mit.genmFK03MitInitialCond_LogData.OutOfUse, CType(144, FK03Mit.genmFK03MitApprovalStateBit))
+                    FK01.FK01_FncToTopGamen(Me.Handle, "")
                     If nRet = 0 Then
                         With lst(0)
                             txtMitNo.Text = .MIT_NO
@@ -431,7 +431,7 @@ Partial Public Class OrderInputForm
                             txtTokskNm2.Text = .TOKSK_NM2
                             ' A quotation always sets the tax text with Kake, whatever the
                             ' customer's own flag is.
-                            SetZeiKbnText(Definitions.genmGenKakeFl.Kake, .TAX_PROC_FL)
+                            SetZeiKbnText(FKDef.genmGenKakeFl.Kake, .TAX_PROC_FL)
                         End With
                         With m_Target
                             .MDATA_NO = lst(0).MDATA_NO
@@ -488,7 +488,7 @@ Partial Public Class OrderInputForm
                             txtTokskCd.Modified = False
                             txtTokskNm1.Text = .TOKSK_NM1
                             txtTokskNm2.Text = .TOKSK_NM2
-                            SetZeiKbnText(Definitions.genmGenKakeFl.Kake, .TAX_PROC_FL)
+                            SetZeiKbnText(FKDef.genmGenKakeFl.Kake, .TAX_PROC_FL)
                         End With
                         With m_Target
                             .MDATA_NO = lst(idx).MDATA_NO
@@ -531,8 +531,8 @@ Partial Public Class OrderInputForm
                     ' The search opens only if the code is empty after validation. Both the search
                     ' and GetTokskStruct must return 0 before m_Toksk is read.
                     If Trim(txtTokskCd.Text) = "" Then
-                        ItemSearch.gusrFK02_TokskCdTop = sTokskCd
-                        If ItemSearch.FK02_Search_Toksk(txtTokskCd.Text, True, ItemSearch.UsageFlag.SiyoOn, m_sKnskInitJigyouCd) = 0 AndAlso GetTokskStruct(ItemSearch.gusrFK02_Toksk.TOKSK_CD, "", MasterDefinitions.defFindSiyoKbn.SiyoOn) = 0 Then
+                        FK02.gusrFK02_TokskCdTop = sTokskCd
+                        If FK02.FK02_Search_Toksk(txtTokskCd.Text, True, FK02.FK02Siyokbn.SiyoOn, m_sKnskInitJigyouCd) = 0 AndAlso GetTokskStruct(FK02.gusrFK02_Toksk.TOKSK_CD, "", MstDef.defFindSiyoKbn.SiyoOn) = 0 Then
                             With m_Toksk
                                 txtTokskCd.Text = .CD
                                 txtTokskCd.Modified = False
@@ -555,7 +555,7 @@ Partial Public Class OrderInputForm
                     End If
                 Else
                     e.Handled = True
-                    FocusHelper.SetFocusToNextControl(Me, CType(sender, Control), Not e.Shift, CType(sender, Control).TabStop, True)
+                    Com09.SetFocusToNextControl(Me, CType(sender, Control), Not e.Shift, CType(sender, Control).TabStop, True)
                 End If
 
             Case Keys.Space, Keys.F4
@@ -563,8 +563,8 @@ Partial Public Class OrderInputForm
                 ' only after a successful pick.
                 If Not txtTokskCd.ReadOnly Then
                     e.Handled = True
-                    ItemSearch.gusrFK02_TokskCdTop = sTokskCd
-                    If ItemSearch.FK02_Search_Toksk(txtTokskCd.Text, True, ItemSearch.UsageFlag.SiyoOn, m_sKnskInitJigyouCd) = 0 AndAlso GetTokskStruct(ItemSearch.gusrFK02_Toksk.TOKSK_CD, "", MasterDefinitions.defFindSiyoKbn.SiyoOn) = 0 Then
+                    FK02.gusrFK02_TokskCdTop = sTokskCd
+                    If FK02.FK02_Search_Toksk(txtTokskCd.Text, True, FK02.FK02Siyokbn.SiyoOn, m_sKnskInitJigyouCd) = 0 AndAlso GetTokskStruct(FK02.gusrFK02_Toksk.TOKSK_CD, "", MstDef.defFindSiyoKbn.SiyoOn) = 0 Then
                         With m_Toksk
                             txtTokskCd.Text = .CD
                             txtTokskCd.Modified = False

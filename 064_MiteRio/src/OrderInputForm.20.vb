@@ -6,7 +6,7 @@ Imports FarPoint.Win.Spread.CellType
 Imports GrapeCity.Win.Editors
 
 Partial Public Class OrderInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 
     ''' <summary>
@@ -16,8 +16,8 @@ Partial Public Class OrderInputForm
     ''' <param name="PI_HikiateZaiko">D06 在庫引当</param>
     ''' <param name="PO_ErrMsg">エラーメッセージ</param>
     ''' <returns>0:正常 0以外:異常</returns>
-    Private Function SetSpdFromList(ByVal PI_Bd As List(Of OrderClass.OrderDetail), _
-                                    ByVal PI_HikiateZaiko As List(Of OrderClass.AvailableStockRecord), _
+    Private Function SetSpdFromList(ByVal PI_Bd As List(Of CLS_D06_Jyu.gtypJyuBd), _
+                                    ByVal PI_HikiateZaiko As List(Of CLS_D06_Jyu.gtypYukoZaiko), _
                                     ByRef PO_ErrMsg As String) As Integer
         ' Stays -255 unless every step completes, so callers see 0 only after the grid, the
         ' allocations and the cursor are all set.

@@ -3,7 +3,7 @@ Imports FarPoint.Win.Spread.CellType
 Imports FarPoint.Win.Misc
 
 Partial Public Class OrderInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '固定値
 
@@ -30,7 +30,7 @@ Partial Public Class OrderInputForm
 
             ' When gunyUSE_KOUSA is 0, the third row of the new line is hidden, so each line must
             ' span at least three rows.
-            If SystemFlags.gunyUSE_KOUSA = 0 Then
+            If FK01.gunyUSE_KOUSA = 0 Then
                 spd1_Main.Rows(PI_RowPos + 2).Visible = False
             End If
 
@@ -104,7 +104,7 @@ Partial Public Class OrderInputForm
                 If GetCellValue_Boolean(spd1_Main,
                                                         PI_FirstRow + .Fld(29).Dan, .Fld(29).Retu) = True Then
                     ' Fields 22 and 23 are cleared only when gunyUSE_SOUKO is Ari.
-                    If SystemFlags.gunyUSE_SOUKO = Definitions.genmKyokaKbn.Ari Then
+                    If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                         Call SetCellValue_String(spd1_Main,
                                                     PI_FirstRow + .Fld(22).Dan, .Fld(22).Retu,
                                                     "", False)
@@ -232,7 +232,7 @@ Partial Public Class OrderInputForm
                                                         PI_FirstRow + .Fld(71).Dan, .Fld(71).Retu)
 
                 ' The shipping flag is read once and applies to every reservation of the line.
-                Dim eSYUKKA_FL As Definitions.genmSyukkaFl = GetCellValue_Integer(spd1_Main,
+                Dim eSYUKKA_FL As FKDef.genmSyukkaFl = GetCellValue_Integer(spd1_Main,
                                                                    PI_FirstRow + .Fld(58).Dan, .Fld(58).Retu)
 
                 ' With index -1 the line has no reservation info and nothing changes. Any other
@@ -253,7 +253,7 @@ Partial Public Class OrderInputForm
                         ' shipped lines set it to 1, so moving back from full shipment makes the
                         ' reservation valid again.
                         If typZaikoHikiateInfo_OneZaiko.SETUDAN_FL = 0 Then
-                            If eSYUKKA_FL = Definitions.genmSyukkaFl.All Then
+                            If eSYUKKA_FL = FKDef.genmSyukkaFl.All Then
                                 '全出荷
                                 typZaikoHikiateInfo_OneZaiko.YUKO_FL = 0
                             Else

@@ -5,7 +5,7 @@ Imports GrapeCity.Win.Editors
 Imports GrapeCity.Win.Editors.Fields
 
 Partial Public Class OrderInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "スプレッドに関する処理"
     ''' <summary>
@@ -29,7 +29,7 @@ Partial Public Class OrderInputForm
         ' The debit price is read and passed on as text, not as a Decimal.
         Dim WW_Tanka3 As String = ""     '単価（借方）格納用
         Dim WW_TankaB As Decimal = 0     '単価（在庫引当単価）格納用
-        Dim WW_Uchi_Zei_Kbn As Definitions.genmJurKeiFl = Definitions.genmJurKeiFl.NotNeed
+        Dim WW_Uchi_Zei_Kbn As FKDef.genmJurKeiFl = FKDef.genmJurKeiFl.NotNeed
         Dim WW_KIN As Decimal = 0      '金額格納用
         Try
             With m_SpdInfo
@@ -43,7 +43,7 @@ Partial Public Class OrderInputForm
                 Dim WW_DenkuCd As String = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(47).Dan, .Fld(47).Retu)
                 ' This index goes straight into m_DenkuJyu for every sign lookup below, so it must
                 ' be a valid index of that array.
-                WW_DenkuFugo = SlipMaster.FK07_GetDenkuIdx(m_DenkuJyu, WW_DenkuCd) 'Inputの場合の電区分識別をもとにメモリの場所を確定
+                WW_DenkuFugo = FK07.FK07_GetDenkuIdx(m_DenkuJyu, WW_DenkuCd) 'Inputの場合の電区分識別をもとにメモリの場所を確定
                 '方書
                 Dim WW_HOUGAKI_NM As String = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(4).Dan, .Fld(4).Retu) 'Inputの場合の方書
                 Dim WW_Suryo1 As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu)
@@ -65,11 +65,11 @@ Partial Public Class OrderInputForm
                 '金額
                 WW_KIN = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(19).Dan, .Fld(19).Retu)
                 '在庫用途区分（金額集計用）
-                Dim WW_ZaikoYoute As Definitions.StockRequirementFlag = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(61).Dan, .Fld(61).Retu), Definitions.StockRequirementFlag)
+                Dim WW_ZaikoYoute As FKDef.genmZaikoYouhi = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(61).Dan, .Fld(61).Retu), FKDef.genmZaikoYouhi)
                 '在庫用途区分（数量集計用）
                 Dim WW_ZaikoYoute2 As Integer = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(70).Dan, .Fld(70).Retu)
                 '消費税集計区分
-                WW_Uchi_Zei_Kbn = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(74).Dan, .Fld(74).Retu), Definitions.genmJurKeiFl)
+                WW_Uchi_Zei_Kbn = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(74).Dan, .Fld(74).Retu), FKDef.genmJurKeiFl)
 
                 '符号付数量/単価の計算を行う。
                 '数量(貸方)
@@ -117,7 +117,7 @@ Partial Public Class OrderInputForm
                             SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(5).Dan, .Fld(5).Retu, "")
                             SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(6).Dan, .Fld(6).Retu, "")
                         Else
-                            If SystemFlags.gkinoJYU_USE_NOUKIMEISAI = True Then
+                            If FK01.gkinoJYU_USE_NOUKIMEISAI = True Then
                                 '納期日が空白なら入力された納期をセット
                                 Dim WW_NOUKI_YMD As String = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(24).Dan, .Fld(24).Retu)
                                 ' An existing due date is kept, and only a blank one takes the
@@ -135,11 +135,11 @@ Partial Public Class OrderInputForm
                             SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(6).Dan, .Fld(6).Retu, "")
                         Else
                             '倉庫契約の場合、在庫、納期ロットは空白にする。
-                            If SystemFlags.gunyUSE_SOUKO = Definitions.genmKyokaKbn.Ari Then
+                            If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                                 SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(22).Dan, .Fld(22).Retu, "") '在庫
                                 SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(23).Dan, .Fld(23).Retu, "") '納期ロット
                             End If
-                            If SystemFlags.gkinoJYU_USE_NOUKIMEISAI = True Then
+                            If FK01.gkinoJYU_USE_NOUKIMEISAI = True Then
                                 '納期日はブランクにする。
                                 SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(24).Dan, .Fld(24).Retu, "")
                             End If
@@ -158,11 +158,11 @@ Partial Public Class OrderInputForm
                             SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(6).Dan, .Fld(6).Retu, "")
                         Else
                             '倉庫契約の場合、在庫、納期ロットは空白にする。
-                            If SystemFlags.gunyUSE_SOUKO = Definitions.genmKyokaKbn.Ari Then
+                            If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                                 SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(22).Dan, .Fld(22).Retu, "") '在庫
                                 SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(23).Dan, .Fld(23).Retu, "") '納期ロット
                             End If
-                            If SystemFlags.gkinoJYU_USE_NOUKIMEISAI = True Then
+                            If FK01.gkinoJYU_USE_NOUKIMEISAI = True Then
                                 '納期日はブランクにする。
                                 SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(24).Dan, .Fld(24).Retu, "")
                             End If
@@ -193,11 +193,11 @@ Partial Public Class OrderInputForm
                         SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(18).Dan, .Fld(18).Retu, 0)
                         SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(5).Dan, .Fld(5).Retu, "")
                         SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(6).Dan, .Fld(6).Retu, "")
-                        If SystemFlags.gunyUSE_SOUKO = Definitions.genmKyokaKbn.Ari Then
+                        If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                             SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(22).Dan, .Fld(22).Retu, "") '在庫
                             SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(23).Dan, .Fld(23).Retu, "") '納期ロット
                         End If
-                        If SystemFlags.gkinoJYU_USE_NOUKIMEISAI = True Then
+                        If FK01.gkinoJYU_USE_NOUKIMEISAI = True Then
                             SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(24).Dan, .Fld(24).Retu, "") '納期
                         End If
                         ' Each quantity and price variable is reset along with its cell, because
@@ -241,12 +241,12 @@ Partial Public Class OrderInputForm
                         SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(60).Dan, .Fld(60).Retu, "")
                         SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(70).Dan, .Fld(70).Retu, 0) '在庫用途区分（数量集計用）
                         SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(69).Dan, .Fld(69).Retu, 0)
-                        WW_ZaikoYoute = Definitions.StockRequirementFlag.NotNeed
+                        WW_ZaikoYoute = FKDef.genmZaikoYouhi.NotNeed
                         SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(61).Dan, .Fld(61).Retu, WW_ZaikoYoute) '在庫用途区分（金額集計用）
                         SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(62).Dan, .Fld(62).Retu, 0)
                         SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(63).Dan, .Fld(63).Retu, 0)
                         SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(64).Dan, .Fld(64).Retu, 0)
-                        WW_Uchi_Zei_Kbn = Definitions.genmJurKeiFl.NotNeed
+                        WW_Uchi_Zei_Kbn = FKDef.genmJurKeiFl.NotNeed
                         SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(74).Dan, .Fld(74).Retu, WW_Uchi_Zei_Kbn) '消費税集計区分
                         SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(65).Dan, .Fld(65).Retu, 0)
                         SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(66).Dan, .Fld(66).Retu, 0)

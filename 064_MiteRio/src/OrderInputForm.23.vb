@@ -7,14 +7,14 @@ Imports System.Data.SqlClient
 
 Partial Public Class OrderInputForm
 
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "スプレッドコントロール入力･油水分離"
 
     ''' <summary>
     ''' スプレットに商品が入力された場合の処理。
     ''' </summary>
-    Private Sub SpdInput_On_HinCd_Input(ByVal PI_FirstRow As Integer, ByVal PI_HinStruct As ItemSearch.gtypHin_Rec, Optional ByVal PI_RefreshTotal As Boolean = True)
+    Private Sub SpdInput_On_HinCd_Input(ByVal PI_FirstRow As Integer, ByVal PI_HinStruct As FK02.gtypHin_Rec, Optional ByVal PI_RefreshTotal As Boolean = True)
         ' Errors never propagate to the caller: any exception is turned into this message and
         ' shown by the Finally block, so an empty string here means the line was filled without
         ' error.
@@ -48,7 +48,7 @@ Partial Public Class OrderInputForm
                 '伝票区分
                 WW_DenpyouKbn = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XHSU_DENP_KBN).Dan, .Fld(SpreadFieldId.XHSU_DENP_KBN).Retu)
 
-                WW_DenkuIdx = SlipMaster.FK07_GetDenkuIdx(m_DenkuJyu, WW_DenpyouKbn)
+                WW_DenkuIdx = FK07.FK07_GetDenkuIdx(m_DenkuJyu, WW_DenpyouKbn)
 
                 WW_Ryou = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XEDT_SUR_RYOU).Dan, .Fld(SpreadFieldId.XEDT_SUR_RYOU).Retu)
 
@@ -146,7 +146,7 @@ Partial Public Class OrderInputForm
 
                 SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XEDT_SIHA_HIN_SYU_CD).Dan, .Fld(SpreadFieldId.XEDT_SIHA_HIN_SYU_CD).Retu, Trim(PI_HinStruct.HIN_SYU_CD_JYU))
 
-                WW_HinsyuIdx = SlipMaster.FK07_GetHinsyuIdx(m_Hinsyu, Trim(PI_HinStruct.HIN_SYU_CD_JYU))
+                WW_HinsyuIdx = FK07.FK07_GetHinsyuIdx(m_Hinsyu, Trim(PI_HinStruct.HIN_SYU_CD_JYU))
                 SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XNAE_SIHA_HIN_SYU).Dan, .Fld(SpreadFieldId.XNAE_SIHA_HIN_SYU).Retu, m_Hinsyu(WW_HinsyuIdx).HIN_SYU_RM)
                 SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XHSU_JYUDEN_HINSYU_BNR).Dan, .Fld(SpreadFieldId.XHSU_JYUDEN_HINSYU_BNR).Retu, m_Hinsyu(WW_HinsyuIdx).HIN_SYU_BNR)
 
@@ -158,7 +158,7 @@ Partial Public Class OrderInputForm
 
                 ' The tax name comes from the sales tax table, looked up by the same tax code that
                 ' gave the rate.
-                WW_KazeiIdx = SlipMaster.FK07_GetKazeiIdx(m_KazeiUri, PI_HinStruct.KAZEI_URICD.Trim())
+                WW_KazeiIdx = FK07.FK07_GetKazeiIdx(m_KazeiUri, PI_HinStruct.KAZEI_URICD.Trim())
 
                 SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XNAE_KAZEI_KBN).Dan, .Fld(SpreadFieldId.XNAE_KAZEI_KBN).Retu, m_KazeiUri(WW_KazeiIdx).KAZEI_RM)
                 SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XHSU_KAZEI_RITU).Dan, .Fld(SpreadFieldId.XHSU_KAZEI_RITU).Retu, WW_Kazeiritsu)
@@ -234,7 +234,7 @@ Partial Public Class OrderInputForm
                     ' others from the stock prices. A G_TANKA_KBN of "K" picks the JUR price, any
                     ' other value the SUR price.
                     Select Case (PI_HinStruct.GENKA_HOU)
-                        Case Definitions.genmGenkaHou.shnSNY
+                        Case FKDef.genmGenkaHou.shnSNY
                             If PI_HinStruct.G_TANKA_KBN = "K" Then
 
                                 '単価　納品の単価（符号は付かない）
@@ -271,7 +271,7 @@ Partial Public Class OrderInputForm
 
                     ' The sales price lookup is given the signed quantity and weight from above,
                     ' so they must be final before this call.
-                    Call UnitPriceCalculator.GetUriTnk(m_FK08UriTnkArg, txtNounyuCd.Text _
+                    Call FK08.GetUriTnk(m_FK08UriTnkArg, txtNounyuCd.Text _
                                                                       , PI_HinStruct.HIN_CD _
                                                                       , PI_HinStruct.SUNPOU_1 _
                                                                       , PI_HinStruct.SUNPOU_2 _
@@ -284,7 +284,7 @@ Partial Public Class OrderInputForm
                                                                       , WW_Jur _
                                                                       , WW_cutTnkKbn _
                                                                       , WW_UriTnk _
-                                                                      , UnitPriceCalculator.FK08GetUriTnk_SorceTable.None _
+                                                                      , FK08.FK08GetUriTnk_SorceTable.None _
                                                                       , PI_HinStruct.KAKERITU_YOUHI)
 
                     '入力された単価がマイナス値の場合、補正処理の為（元に戻す）

@@ -1,5 +1,5 @@
 Partial Public Class OrderInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
     '------------------------------------------------------------------------------------------------------------
     '   グローバル変数
     '------------------------------------------------------------------------------------------------------------
@@ -41,7 +41,7 @@ Partial Public Class OrderInputForm
                 SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(I01.col.KataKisyu).Dan, .Fld(I01.col.KataKisyu).Retu, "")
 
                 ' These cells are only reset when the warehouse setting is enabled.
-                If SystemFlags.gunyUSE_SOUKO = Definitions.genmKyokaKbn.Ari Then
+                If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
 
                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(I01.col.NawateKbn).Dan, .Fld(I01.col.NawateKbn).Retu, "")
 
@@ -51,7 +51,7 @@ Partial Public Class OrderInputForm
 
                 ' The shipping date is only cleared when that setting is on. Otherwise it is left
                 ' as entered.
-                If SystemFlags.gkinoJYU_USE_NOUKIMEISAI = True Then
+                If FK01.gkinoJYU_USE_NOUKIMEISAI = True Then
 
                     SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(I01.col.HacYmd).Dan, .Fld(I01.col.HacYmd).Retu, "")
 

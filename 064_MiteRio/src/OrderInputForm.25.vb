@@ -1,5 +1,5 @@
 Partial Public Class OrderInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "定数・型定義"
 
@@ -20,7 +20,7 @@ Partial Public Class OrderInputForm
                                 Optional ByVal PI_RefreshTotal As Boolean = True)
         Dim msg As String = ""
 
-        Dim CUT_TNK_KBN As Definitions.genmCutTnkKbn
+        Dim CUT_TNK_KBN As FKDef.genmCutTnkKbn
         Dim DENKU_KBN As String
         Dim TOKHIN_CD As String
 
@@ -79,11 +79,11 @@ Partial Public Class OrderInputForm
 
             ' The customer-part price lookup runs only when the system flag is 2 or more.
             ' Otherwise the grid price is used as it stands.
-            If (SystemFlags.gunyTOKHIN_TANKA_KBN >= 2) Then
+            If (FK01.gunyTOKHIN_TANKA_KBN >= 2) Then
                 '得意先品番で単価設定が見つかった場合は、画面上の単価を更新する
                 '該当する単価が見つからなかった場合は更新なし
                 Dim TekiTanka As Decimal
-                Dim KariTankaKbn As UnitPriceCalculator.FK08GetUriTnk_SorceTable
+                Dim KariTankaKbn As FK08.FK08GetUriTnk_SorceTable
 
                 ' Only slip types 410 and 420 take the lookup. Every other slip type keeps the
                 ' grid price.
@@ -92,22 +92,22 @@ Partial Public Class OrderInputForm
                     ' unchanged.
                     If (TOKHIN_CD <> "") Then
                         TekiTanka = 0
-                        KariTankaKbn = UnitPriceCalculator.FK08GetUriTnk_SorceTable.None
+                        KariTankaKbn = FK08.FK08GetUriTnk_SorceTable.None
 
                         ' The price is taken only when the call returns 0 and reports SurTnk as
                         ' its source. Any other outcome leaves TANKA as it was in the grid.
-                        If UnitPriceCalculator.GetUriTnk(m_FK08UriTnkArg, txtNounyuCd.Text, TOKHIN_CD,
+                        If FK08.GetUriTnk(m_FK08UriTnkArg, txtNounyuCd.Text, TOKHIN_CD,
                                      L_B_KAKER_L, L_B_KAKER_M, L_B_KAKER_S,
                                      TANKA_KBN, CHUSI_NO, CHUSI_EDA_NO,
                                      txtDenYmd.Text.Trim, SURYO, SURYO_HASU_SYOSAI,
-                                     CUT_TNK_KBN, TekiTanka, KariTankaKbn, Definitions.genmKakerituYouhi.Need) = 0 Then
+                                     CUT_TNK_KBN, TekiTanka, KariTankaKbn, FKDef.genmKakerituYouhi.Need) = 0 Then
                             'ソースが得意先品番単価の場合
-                            If KariTankaKbn = UnitPriceCalculator.FK08GetUriTnk_SorceTable.SurTnk Then
+                            If KariTankaKbn = FK08.FK08GetUriTnk_SorceTable.SurTnk Then
                                 'かつ、単価に更新があった場合に再設定(不等価判定)
                                 If TekiTanka <> TANKA Then
                                     TANKA = TekiTanka
                                     '課税処理区分が伝票内税の場合
-                                    If m_Target.TAX_PROC_FL = Definitions.genmTaxProcFl.DenUti Then
+                                    If m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.DenUti Then
                                         ' TANKA is both input and output, so the looked-up price
                                         ' is replaced by its tax-inclusive form before it reaches
                                         ' the grid.
@@ -206,7 +206,7 @@ Partial Public Class OrderInputForm
         Dim GENKA_KIN As Decimal
 
         ' The default is always replaced by the value read from the grid below.
-        Dim GENKA_HOU As Definitions.genmGenkaHou = Definitions.genmGenkaHou.StandardCost
+        Dim GENKA_HOU As FKDef.genmGenkaHou = FKDef.genmGenkaHou.StandardCost
 
         Try
             Dim GENKA_TNK_STD As Decimal
@@ -218,7 +218,7 @@ Partial Public Class OrderInputForm
                                                     m_SpdInfo.Fld(SpreadFieldId.DENKU_KBN).Retu)
             ' m_DenkuJyu is later indexed with this value without a check. It must be a valid
             ' index for every slip type that passes the 410/420 test.
-            DenkuIdx = SlipMaster.FK07_GetDenkuIdx(m_DenkuJyu, DENKU_KBN)
+            DenkuIdx = FK07.FK07_GetDenkuIdx(m_DenkuJyu, DENKU_KBN)
 
             SURYO = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.SURYO).Dan,
                                                  m_SpdInfo.Fld(SpreadFieldId.SURYO).Retu)
@@ -446,8 +446,8 @@ Partial Public Class OrderInputForm
         Dim CHUSI_EDA_NO As String = ""
 
         Try
-            Dim CUT_TNK_KBN As Definitions.genmCutTnkKbn
-            Dim GENKA_HOU As Definitions.genmGenkaHou
+            Dim CUT_TNK_KBN As FKDef.genmCutTnkKbn
+            Dim GENKA_HOU As FKDef.genmGenkaHou
             Dim GENKA_TANKA_KBN As String
 
             Dim GENKA_TNK_STD_K As Decimal
@@ -461,7 +461,7 @@ Partial Public Class OrderInputForm
 
             DENKU_KBN = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.DENKU_KBN).Dan,
                                                     m_SpdInfo.Fld(SpreadFieldId.DENKU_KBN).Retu)
-            DenkuIdx = SlipMaster.FK07_GetDenkuIdx(m_DenkuJyu, DENKU_KBN)
+            DenkuIdx = FK07.FK07_GetDenkuIdx(m_DenkuJyu, DENKU_KBN)
 
             TOKHIN_CD = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.TOKHIN_CD).Dan,
                                                     m_SpdInfo.Fld(SpreadFieldId.TOKHIN_CD).Retu)
@@ -507,12 +507,12 @@ Partial Public Class OrderInputForm
             ' as the call leaves it.
             If PI_GetTanka Then
                 '単価計算
-                UnitPriceCalculator.GetUriTnk(m_FK08UriTnkArg,
+                FK08.GetUriTnk(m_FK08UriTnkArg,
                           txtNounyuCd.Text, TOKHIN_CD,
                           L_B_KAKER_L, L_B_KAKER_M, L_B_KAKER_S,
                           TANKA_KBN, CHUSI_NO, CHUSI_EDA_NO,
                           txtDenYmd.Text.Trim, SURYO, SURYO_HASU_SYOSAI,
-                          CUT_TNK_KBN, TANKA, , Definitions.genmKakerituYouhi.Need)
+                          CUT_TNK_KBN, TANKA, , FKDef.genmKakerituYouhi.Need)
 
                 ' The looked-up price is given the slip-type sign the same way as cost price: take
                 ' the absolute value, then multiply by TANKA_FUGO. The tax-inclusive step below
@@ -521,7 +521,7 @@ Partial Public Class OrderInputForm
 
                 ' This runs only inside the lookup branch, so a price kept from the grid is not
                 ' adjusted for tax again.
-                If m_Target.TAX_PROC_FL = Definitions.genmTaxProcFl.DenUti Then
+                If m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.DenUti Then
                     AutoCalc_TankaUti(TANKA, ZEI_RITU,
                                       m_Toksk.KNG_HSU_FL, TANKA)
                 End If
@@ -558,7 +558,7 @@ Partial Public Class OrderInputForm
             ' With CutOnly the cost price is set to 0 whatever GENKA_HOU is. RecalcFlg is passed
             ' again and may already be True from the amount write; the flag is not read after this
             ' call.
-            If CUT_TNK_KBN = Definitions.genmCutTnkKbn.CutOnly Then
+            If CUT_TNK_KBN = FKDef.genmCutTnkKbn.CutOnly Then
                 '原価方法に依らず0が入る
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.GENKA_TNK).Dan,
                                              m_SpdInfo.Fld(SpreadFieldId.GENKA_TNK).Retu,

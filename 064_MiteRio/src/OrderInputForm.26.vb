@@ -5,7 +5,7 @@ Imports GrapeCity.Win.Editors
 Imports FarPoint.Win.Spread
 
 Partial Public Class OrderInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 
 #Region " 方式の共通部分 【入力／内部処理】 "
@@ -23,18 +23,18 @@ Partial Public Class OrderInputForm
         Dim strUnchinjyu As String = ""
         Dim strHoukaJyu As String = ""
         Try
-            Dim lngCutTnkKbn As Definitions.genmCutTnkKbn
+            Dim lngCutTnkKbn As FKDef.genmCutTnkKbn
             With m_SpdInfo
 
                 '------------------------
                 '値の取得（当行分）
                 '------------------------
-                lngCutTnkKbn = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(1).Dan, .Fld(1).Retu), Definitions.genmCutTnkKbn)
+                lngCutTnkKbn = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(1).Dan, .Fld(1).Retu), FKDef.genmCutTnkKbn)
                 Dim strDenkuCd As String = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(47).Dan, .Fld(47).Retu)
                 ' This index picks the slip type's price sign. The fetched price goes through
                 ' Math.Abs before it is multiplied, so the sign comes only from that factor: with
                 ' a factor of -1, both 1200 and -1200 become -1200.
-                Dim intDenkuIdx As Integer = SlipMaster.FK07_GetDenkuIdx(m_DenkuJyu, strDenkuCd)
+                Dim intDenkuIdx As Integer = FK07.FK07_GetDenkuIdx(m_DenkuJyu, strDenkuCd)
                 Dim strHinCd As String = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(4).Dan, .Fld(4).Retu)
                 Dim decIreSuu As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(20).Dan, .Fld(20).Retu)
                 Dim decIreISuu As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(21).Dan, .Fld(21).Retu)
@@ -56,7 +56,7 @@ Partial Public Class OrderInputForm
                 '------------------------
                 If PI_GetTanka = True Then
                     '販売単価の再取得
-                    UnitPriceCalculator.GetUriTnk(m_FK08UriTnkArg _
+                    FK08.GetUriTnk(m_FK08UriTnkArg _
                                 , txtNounyuCd.Text _
                                 , strHinCd _
                                 , decSetuNisu _
@@ -70,13 +70,13 @@ Partial Public Class OrderInputForm
                                 , decIreISuu _
                                 , lngCutTnkKbn _
                                 , decTanka _
-                                , UnitPriceCalculator.FK08GetUriTnk_SorceTable.None _
-                                , Definitions.genmKakerituYouhi.Need)
+                                , FK08.FK08GetUriTnk_SorceTable.None _
+                                , FKDef.genmKakerituYouhi.Need)
                     '伝区の単価符号を乗じる
                     decTanka = Math.Abs(decTanka) * m_DenkuJyu(intDenkuIdx).TANKA_FUGO
 
                     '内税なら単価を算出
-                    If m_Target.TAX_PROC_FL = Definitions.genmTaxProcFl.DenUti Then
+                    If m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.DenUti Then
                         ' The price is converted after the slip sign is applied, and only for
                         ' tax-inclusive processing. The same variable is passed as both input and
                         ' output.
@@ -244,7 +244,7 @@ Partial Public Class OrderInputForm
                 '課税区分
                 strKazeiKbn = Trim(SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(48).Dan, .Fld(48).Retu))
                 '税率
-                intZeiritu = TaxRateModule.FK14_GetZeirit(m_KazeiAll, strKazeiKbn, m_KjnDate.TaxKjnYmd)
+                intZeiritu = MDL_FK14.FK14_GetZeirit(m_KazeiAll, strKazeiKbn, m_KjnDate.TaxKjnYmd)
                 '項目の表示　(税率)
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(49).Dan, .Fld(49).Retu, CDec(intZeiritu), BlnChangeLine)
 

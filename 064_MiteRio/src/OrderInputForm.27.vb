@@ -2,7 +2,7 @@ Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
 
 Partial Public Class OrderInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "Spd設定（新行）処理"
 
@@ -24,7 +24,7 @@ Partial Public Class OrderInputForm
                 Dim WW_GoodsKbn2 As String
                 Dim WW_Sabun As Integer
                 Dim WW_KeihiBunruiID As Integer
-                Dim WW_ZaikoKeri As Definitions.StockRequirementFlag
+                Dim WW_ZaikoKeri As FKDef.genmZaikoYouhi
                 Dim WW_Delete As Integer
                 Dim WW_Main As Integer
                 Dim WW_NYUURYOKUTEISEI As Boolean
@@ -39,7 +39,7 @@ Partial Public Class OrderInputForm
                 ' The integer is cast to the enum without a range check, so a value with no
                 ' matching member still converts. It never equals Need, so it keeps the warehouse
                 ' cell locked at the check further down.
-                WW_ZaikoKeri = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(61).Dan, .Fld(61).Retu), Definitions.StockRequirementFlag)
+                WW_ZaikoKeri = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(61).Dan, .Fld(61).Retu), FKDef.genmZaikoYouhi)
                 WW_KeihiBunruiID = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(57).Dan, .Fld(57).Retu)
                 WW_Sabun = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(69).Dan, .Fld(69).Retu)
                 WW_NYUURYOKUTEISEI = SpdComm.GetCellValue_Boolean(spd1_Main, PI_FirstRow + .Fld(29).Dan, .Fld(29).Retu)
@@ -98,7 +98,7 @@ Partial Public Class OrderInputForm
 
 
                         '倉庫コード
-                        If gunyUSE_SOUKO = Definitions.genmKyokaKbn.Ari Then
+                        If gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                             ' This cell and the schedule cell below are set only when the setting
                             ' is on. When it is off the cell is not touched and keeps its earlier
                             ' state rather than being reset.
@@ -237,7 +237,7 @@ Partial Public Class OrderInputForm
                             If WW_GoodsKbn1 = "412" OrElse _
                                 WW_GoodsKbn1 = "422" Then
                                 '倉庫名
-                                If gunyUSE_SOUKO = Definitions.genmKyokaKbn.Ari Then
+                                If gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(22).Dan, .Fld(22).Retu, False)
                                 End If
                                 '納期明細
@@ -252,7 +252,7 @@ Partial Public Class OrderInputForm
                             ElseIf WW_GoodsKbn1 = "413" OrElse _
                                     WW_GoodsKbn1 = "423" Then
                                 '倉庫名
-                                If gunyUSE_SOUKO = Definitions.genmKyokaKbn.Ari Then
+                                If gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(22).Dan, .Fld(22).Retu, False)
                                 End If
                                 '納期明細
@@ -268,12 +268,12 @@ Partial Public Class OrderInputForm
 
                         Else
                             '倉庫名
-                            If gunyUSE_SOUKO = Definitions.genmKyokaKbn.Ari Then
+                            If gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                                 ' The warehouse cell opens only when the row needs stock and the
                                 ' field 29 flag read at the top is False. Both operands of And are
                                 ' always evaluated, which does no harm here because both are plain
                                 ' comparisons.
-                                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(22).Dan, .Fld(22).Retu, (WW_ZaikoKeri = Definitions.StockRequirementFlag.Need And WW_NYUURYOKUTEISEI = False))
+                                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(22).Dan, .Fld(22).Retu, (WW_ZaikoKeri = FKDef.genmZaikoYouhi.Need And WW_NYUURYOKUTEISEI = False))
                             End If
                             '納期明細
                             If gkinoJYU_USE_NOUKIMEISAI = True Then
@@ -307,7 +307,7 @@ Partial Public Class OrderInputForm
                     '処理
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(6).Dan, .Fld(6).Retu, True)
 
-                    If gunyUSE_SOUKO = Definitions.genmKyokaKbn.Ari Then
+                    If gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                         ' In this branch the warehouse cell is locked whenever the setting is on,
                         ' whatever the stock requirement.
                         SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(22).Dan, .Fld(22).Retu, False)

@@ -1,7 +1,7 @@
 Imports FarPoint.Win.Spread
 Imports GrapeCity.Win.Editors
 Partial Public Class OrderInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     'スプレッド関連構造体
 
@@ -98,21 +98,21 @@ Partial Public Class OrderInputForm
                         Select Case strDenkuCdNow
 
                             Case "410", "420"
-                                If m_Target.GENKAKE_FL = Definitions.genmGenKakeFl.Cash Then
+                                If m_Target.GENKAKE_FL = FKDef.genmGenKakeFl.Cash Then
                                     strDenkuCdNow = "420"
                                 Else
                                     strDenkuCdNow = "410"
                                 End If
 
                             Case "412", "422"
-                                If m_Target.GENKAKE_FL = Definitions.genmGenKakeFl.Cash Then
+                                If m_Target.GENKAKE_FL = FKDef.genmGenKakeFl.Cash Then
                                     strDenkuCdNow = "422"
                                 Else
                                     strDenkuCdNow = "412"
                                 End If
 
                             Case "413", "423"
-                                If m_Target.GENKAKE_FL = Definitions.genmGenKakeFl.Cash Then
+                                If m_Target.GENKAKE_FL = FKDef.genmGenKakeFl.Cash Then
                                     strDenkuCdNow = "423"
                                 Else
                                     strDenkuCdNow = "413"
@@ -133,7 +133,7 @@ Partial Public Class OrderInputForm
                         ' An index of -1 means the code is missing from m_DenkuJyu. This also
                         ' stops the loop, and rows above keep their changes. Otherwise the code in
                         ' field 47 and its name in field 2 are written together.
-                        lngIdx = SlipMaster.FK07_GetDenkuIdx(m_DenkuJyu, strDenkuCdNow)
+                        lngIdx = FK07.FK07_GetDenkuIdx(m_DenkuJyu, strDenkuCdNow)
 
                         If lngIdx = -1 Then
                             PO_ErrMsg = "システムエラーです。" _
@@ -270,8 +270,8 @@ Partial Public Class OrderInputForm
 
                 ' Group taxes are added to the grand total only in the two outside-tax modes.
                 ' Every other mode shows KIN unchanged.
-                If m_Target.TAX_PROC_FL = Definitions.genmTaxProcFl.DenSoto _
-                OrElse m_Target.TAX_PROC_FL = Definitions.genmTaxProcFl.DenMeisaiSoto _
+                If m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.DenSoto _
+                OrElse m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.DenMeisaiSoto _
                 Then
                     Dim decZeiTotal As Decimal = 0
 
@@ -294,7 +294,7 @@ Partial Public Class OrderInputForm
                 If .KIN <> 0 Then
                     ' For example, KIN 2000 and GENKA 1500 give 500 × 100 / 2000 = 25. A slip
                     ' whose KIN is 0 shows 0.
-                    intRate = CInt(RoundingUtil.COM07_RoundDecimal(((.KIN - .GENKA) * 100) / .KIN, 0, RoundingUtil.Com07_RoundKbn.UpDown, False))
+                    intRate = CInt(Com07.COM07_RoundDecimal(((.KIN - .GENKA) * 100) / .KIN, 0, Com07.Com07_RoundKbn.UpDown, False))
                 End If
 
                 SetNumericLabelText(Me.lblArariRitu, intRate, "")
@@ -460,11 +460,11 @@ Partial Public Class OrderInputForm
                         If blnHasuuOnly = False Then
 
                             Select Case m_Target.TAX_PROC_FL
-                                Case Definitions.genmTaxProcFl.DenUti
+                                Case FKDef.genmTaxProcFl.DenUti
                                     '税込金額に含まれる税額を計上
                                     decIkkatuZei = (tipWork.KIN * tipWork.ZEIRIT) / (100 + tipWork.ZEIRIT)
 
-                                Case Definitions.genmTaxProcFl.DenMeisaiSoto
+                                Case FKDef.genmTaxProcFl.DenMeisaiSoto
                                     '明細ごとに外税で計算されたものを採用
                                     decIkkatuZei = tipWork.ZEI
 
@@ -485,7 +485,7 @@ Partial Public Class OrderInputForm
 
                         ' Rounded to whole units with the customer's rounding mode, so each tax
                         ' group is rounded once as a whole.
-                        decIkkatuZei = CDec(RoundingUtil.COM07_RoundDecimal(decIkkatuZei, 0, CType(m_Toksk.TAX_HSU_FL, RoundingUtil.Com07_RoundKbn), False))
+                        decIkkatuZei = CDec(Com07.COM07_RoundDecimal(decIkkatuZei, 0, CType(m_Toksk.TAX_HSU_FL, Com07.Com07_RoundKbn), False))
 
                         ' Difference between the slip-level tax and the sum of line taxes. For
                         ' example, a slip tax of 80 against line taxes totalling 79 gives 1.
@@ -567,7 +567,7 @@ Partial Public Class OrderInputForm
         ' 2.5 × 4 = 10.
         Try
             '単位長さ x 員数
-            decJyuNagasa = CDec(RoundingUtil.COM07_RoundDecimal(PI_TaniNagasa * PI_Insu, SystemFlags.gKetaNAGASA_SYOSU_CALC, RoundingUtil.Com07_RoundKbn.UpDown, False))
+            decJyuNagasa = CDec(Com07.COM07_RoundDecimal(PI_TaniNagasa * PI_Insu, FK01.gKetaNAGASA_SYOSU_CALC, Com07.Com07_RoundKbn.UpDown, False))
 
             '桁チェック
             If -9999999L > decJyuNagasa OrElse decJyuNagasa > 9999999L Then

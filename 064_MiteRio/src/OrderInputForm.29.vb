@@ -1,5 +1,5 @@
 Partial Public Class OrderInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '受注用スプレッドレイアウト
 
@@ -17,8 +17,8 @@ Partial Public Class OrderInputForm
                            , ByVal PI_Hijyu As Decimal _
                            , ByVal PI_Metuke As Decimal _
                            , ByVal PI_LotRenban As Integer _
-                           , ByVal PI_JurKeiFl As Definitions.genmJurKeiFl _
-                           , ByVal PI_LotFl As Definitions.genmLotFl _
+                           , ByVal PI_JurKeiFl As FKDef.genmJurKeiFl _
+                           , ByVal PI_LotFl As FKDef.genmLotFl _
                            , ByRef PO_TaniJur As Decimal)
         Dim wMsg As String = ""
         Dim wOverFlowFl As Boolean = False
@@ -37,11 +37,11 @@ Partial Public Class OrderInputForm
 
             ' Every shape formula sits inside this branch. Under any other rounding method
             ' wTaniJur stays 0, and 0 is written back to PO_TaniJur, even for JurSur.
-            If SystemFlags.gunyMARUME_KEI_HOU = Definitions.genmMarumeKeiHou.Jis Then
+            If FK01.gunyMARUME_KEI_HOU = FKDef.genmMarumeKeiHou.Jis Then
                 'JIS丸め
                 Select Case PI_JurKeiFl
                     '管
-                    Case Definitions.genmJurKeiFl.Kan
+                    Case FKDef.genmJurKeiFl.Kan
                         ' Each stage is rounded before the next one uses it, so merging or
                         ' reordering the steps changes the last digits. Example: specific gravity
                         ' 7.85 gives 7.85 × 3.1416 / 1000 = 0.02466156 before the 4-digit
@@ -60,7 +60,7 @@ Partial Public Class OrderInputForm
                                                   , True)
 
                         '丸
-                    Case Definitions.genmJurKeiFl.Maru
+                    Case FKDef.genmJurKeiFl.Maru
                         wHijyu = COM07_MarumeEx((wHijyu * 3.1416 / 1000) _
                                                 , 4 _
                                                 , True)
@@ -72,7 +72,7 @@ Partial Public Class OrderInputForm
                                                   , True)
 
                         '平鋼
-                    Case Definitions.genmJurKeiFl.FlatBar
+                    Case FKDef.genmJurKeiFl.FlatBar
                         wTaniJur = COM07_MarumeEx(CDec(COM07_MarumeEx(wSnp1 * wSnp2 * wHijyu / 1000 _
                                                                  , 3 _
                                                                 , True)) _
@@ -82,7 +82,7 @@ Partial Public Class OrderInputForm
 
 
                         '板
-                    Case Definitions.genmJurKeiFl.Ita
+                    Case FKDef.genmJurKeiFl.Ita
                         ' Unlike the other shapes there is no length division here. The result is
                         ' area × weight per area. Example: 1000 × 2000 / 1,000,000 = 2, and 3.2 ×
                         ' 7.85 = 25.12 with PI_Metuke 0, giving 2 × 25.12 = 50.24.
@@ -103,7 +103,7 @@ Partial Public Class OrderInputForm
 
 
                         '六角
-                    Case Definitions.genmJurKeiFl.Rokkaku
+                    Case FKDef.genmJurKeiFl.Rokkaku
                         wTaniJur = COM07_MarumeEx(CDec(COM07_MarumeEx((wSnp1 / 2) * (wSnp1 / 2) * 3.464 * wHijyu / 1000 _
                                                                  , 3 _
                                                                  , True)) _
@@ -112,8 +112,8 @@ Partial Public Class OrderInputForm
                                                   , True)
 
                         'コイル
-                    Case Definitions.genmJurKeiFl.Coil
-                        If (PI_LotFl = Definitions.genmLotFl.LOT And PI_LotRenban <> 0) Then
+                    Case FKDef.genmJurKeiFl.Coil
+                        If (PI_LotFl = FKDef.genmLotFl.LOT And PI_LotRenban <> 0) Then
                             ' If the lot lookup fails, Exit Try jumps past the fallback below, so
                             ' the caller's unit weight is replaced by 0 and any message from the
                             ' lookup is shown.
@@ -139,8 +139,8 @@ Partial Public Class OrderInputForm
 
                     ' For these kinds the unit weight is entered by hand, so the caller's value
                     ' passes through unchanged.
-                    Case Definitions.genmJurKeiFl.JurSur, _
-                         Definitions.genmJurKeiFl.JurNagasaSur
+                    Case FKDef.genmJurKeiFl.JurSur, _
+                         FKDef.genmJurKeiFl.JurNagasaSur
                         wTaniJur = PO_TaniJur
                 End Select
             End If
@@ -180,11 +180,11 @@ Partial Public Class OrderInputForm
     ''' Weight is unit weight × count, rounded by PI_JurHsuFl. Any other PI_JurHsuFl value, or a
     ''' shape kind not in either Case list, leaves the weight at 0.
     ''' </summary>
-    Private Sub AutoCalc_Jur(ByVal PI_JurKeiFl As Definitions.genmJurKeiFl _
+    Private Sub AutoCalc_Jur(ByVal PI_JurKeiFl As FKDef.genmJurKeiFl _
                                , ByVal PI_TaniJur As Decimal _
                                , ByVal PI_Sunpou4 As Decimal _
                                , ByVal PI_Insu As Decimal _
-                               , ByVal PI_JurHsuFl As Definitions.genmJurHsuFl _
+                               , ByVal PI_JurHsuFl As FKDef.genmJurHsuFl _
                                , ByRef PO_Jur As Decimal)
         Dim wMsg As String = ""
         Dim wOverFlowFl As Boolean = False
@@ -193,39 +193,39 @@ Partial Public Class OrderInputForm
         wTaniJur = 0.0
         Try
             Select Case PI_JurKeiFl
-                Case Definitions.genmJurKeiFl.Kan, _
-                     Definitions.genmJurKeiFl.Maru, _
-                     Definitions.genmJurKeiFl.Ita, _
-                     Definitions.genmJurKeiFl.JurSur, _
-                     Definitions.genmJurKeiFl.Rokkaku, _
-                     Definitions.genmJurKeiFl.FlatBar, _
-                     Definitions.genmJurKeiFl.Coil
+                Case FKDef.genmJurKeiFl.Kan, _
+                     FKDef.genmJurKeiFl.Maru, _
+                     FKDef.genmJurKeiFl.Ita, _
+                     FKDef.genmJurKeiFl.JurSur, _
+                     FKDef.genmJurKeiFl.Rokkaku, _
+                     FKDef.genmJurKeiFl.FlatBar, _
+                     FKDef.genmJurKeiFl.Coil
                     Select Case PI_JurHsuFl
-                        Case Definitions.genmJurHsuFl.MarumeJis
+                        Case FKDef.genmJurHsuFl.MarumeJis
                             ' JIS rounding uses 1 digit. MarumeUpDown below uses 0 digits, and
                             ' both Unyou kinds use the system weight digits.
                             wTaniJur = COM07_MarumeEx(PI_TaniJur * PI_Insu _
                                                      , 1 _
                                                      , True)
-                        Case Definitions.genmJurHsuFl.MarumeUpDown
+                        Case FKDef.genmJurHsuFl.MarumeUpDown
                             wTaniJur = COM07_RoundDecimal(PI_TaniJur * PI_Insu _
                                                          , 0 _
-                                                          , RoundingUtil.Com07_RoundKbn.UpDown _
+                                                          , Com07.Com07_RoundKbn.UpDown _
                                                           , False)
-                        Case Definitions.genmJurHsuFl.UnyouJis
+                        Case FKDef.genmJurHsuFl.UnyouJis
                             wTaniJur = COM07_MarumeEx(PI_TaniJur * PI_Insu _
-                                                      , SystemFlags.gKetaJUR_SYOSU_CALC _
+                                                      , FK01.gKetaJUR_SYOSU_CALC _
                                                       , False)
-                        Case Definitions.genmJurHsuFl.UnyouDown
+                        Case FKDef.genmJurHsuFl.UnyouDown
                             wTaniJur = COM07_RoundDecimal(PI_TaniJur * PI_Insu _
-                                                          , SystemFlags.gKetaJUR_SYOSU_CALC _
-                                                          , RoundingUtil.Com07_RoundKbn.Down _
+                                                          , FK01.gKetaJUR_SYOSU_CALC _
+                                                          , Com07.Com07_RoundKbn.Down _
                                                           , False)
                     End Select
 
                 ' Here the unit weight is per length, so it is first turned into a per-piece
                 ' weight. Example: 2.5 × 3000 / 1000 = 7.5, then × 4 pieces = 30.0.
-                Case Definitions.genmJurKeiFl.JurNagasaSur
+                Case FKDef.genmJurKeiFl.JurNagasaSur
                     Dim wTaniJur1 As Decimal
 
                     '単位重量、長さでの単位重量
@@ -234,23 +234,23 @@ Partial Public Class OrderInputForm
                                                , True)
 
                     Select Case PI_JurHsuFl
-                        Case Definitions.genmJurHsuFl.MarumeJis
+                        Case FKDef.genmJurHsuFl.MarumeJis
                             wTaniJur = COM07_MarumeEx(wTaniJur1 * PI_Insu _
                                                       , 1 _
                                                       , True)
-                        Case Definitions.genmJurHsuFl.MarumeUpDown
+                        Case FKDef.genmJurHsuFl.MarumeUpDown
                             wTaniJur = COM07_RoundDecimal(wTaniJur1 * PI_Insu _
                                                           , 0 _
-                                                          , RoundingUtil.Com07_RoundKbn.UpDown _
+                                                          , Com07.Com07_RoundKbn.UpDown _
                                                           , False)
-                        Case Definitions.genmJurHsuFl.UnyouJis
+                        Case FKDef.genmJurHsuFl.UnyouJis
                             wTaniJur = COM07_MarumeEx(wTaniJur1 * PI_Insu _
-                                                      , SystemFlags.gKetaJUR_SYOSU_CALC _
+                                                      , FK01.gKetaJUR_SYOSU_CALC _
                                                       , False)
-                        Case Definitions.genmJurHsuFl.UnyouDown
+                        Case FKDef.genmJurHsuFl.UnyouDown
                             wTaniJur = COM07_RoundDecimal(wTaniJur1 * PI_Insu _
-                                                          , SystemFlags.gKetaJUR_SYOSU_CALC _
-                                                          , RoundingUtil.Com07_RoundKbn.Down _
+                                                          , FK01.gKetaJUR_SYOSU_CALC _
+                                                          , Com07.Com07_RoundKbn.Down _
                                                           , False)
                     End Select
             End Select
@@ -291,7 +291,7 @@ Partial Public Class OrderInputForm
                                , ByVal PI_Insu As Decimal _
                                , ByVal PI_Jur As Decimal _
                                , ByVal PI_GenTanka As Decimal _
-                               , ByVal PI_KngHsuFl As Definitions.genmKngHsuFl _
+                               , ByVal PI_KngHsuFl As FKDef.genmKngHsuFl _
                                , ByRef PO_Genka As Decimal)
         Dim wMsg As String = ""
         Dim wOverFlowFl As Boolean = False
@@ -303,13 +303,13 @@ Partial Public Class OrderInputForm
                 ' Example: weight 30.0 × unit cost 120 = 3600.
                 wGenka = COM07_RoundDecimal(PI_Jur * PI_GenTanka _
                                         , 0 _
-                                        , RoundingUtil.Com07_RoundKbn.UpDown _
+                                        , Com07.Com07_RoundKbn.UpDown _
                                         , False)
 
             Else
                 wGenka = COM07_RoundDecimal(PI_Insu * PI_GenTanka _
                                         , 0 _
-                                        , RoundingUtil.Com07_RoundKbn.UpDown _
+                                        , Com07.Com07_RoundKbn.UpDown _
                                         , False)
             End If
 
@@ -351,7 +351,7 @@ Partial Public Class OrderInputForm
     ''' </summary>
     Private Sub AutoCalc_TankaUti(ByVal PI_TankaNuki As Decimal _
                                    , ByVal PI_Zeirit As Decimal _
-                                   , ByVal PI_KngHsuFl As Definitions.genmKngHsuFl _
+                                   , ByVal PI_KngHsuFl As FKDef.genmKngHsuFl _
                                    , ByRef PI_TankaKomu As Decimal)
         Dim wMsg As String = ""
         Dim wOverFlowFl As Boolean = False
@@ -363,7 +363,7 @@ Partial Public Class OrderInputForm
             ' governs the tax-included unit price.
             wTanka = COM07_RoundDecimal(PI_TankaNuki _
                                         * (1 + (PI_Zeirit / 100)) _
-                                        , SystemFlags.gKetaTANKA_SYOSU_CALC _
+                                        , FK01.gKetaTANKA_SYOSU_CALC _
                                         , PI_KngHsuFl _
                                         , True)
 
@@ -404,7 +404,7 @@ Partial Public Class OrderInputForm
                                , ByVal PI_Insu As Decimal _
                                , ByVal PI_Jur As Decimal _
                                , ByVal PI_Tanka As Decimal _
-                               , ByVal PI_KngHsuFl As Definitions.genmKngHsuFl _
+                               , ByVal PI_KngHsuFl As FKDef.genmKngHsuFl _
                                , ByRef PO_Kin As Decimal)
         Dim wMsg As String = ""
         Dim wOverFlowFl As Boolean = False
@@ -458,8 +458,8 @@ Partial Public Class OrderInputForm
     ''' as untaxed, with zero tax.
     ''' </summary>
     Private Sub AutoCalc_LineZei(ByVal PI_Kin As Decimal _
-                                   , ByVal PI_TaxProcFl As Definitions.genmTaxProcFl _
-                                   , ByVal PI_TaxHsuFl As Definitions.genmTaxHsuFl _
+                                   , ByVal PI_TaxProcFl As FKDef.genmTaxProcFl _
+                                   , ByVal PI_TaxHsuFl As FKDef.genmTaxHsuFl _
                                    , ByVal PI_Zeirit As Integer _
                                    , ByRef PO_Zeioff As Decimal _
                                    , ByRef PO_Zei As Decimal)
@@ -472,20 +472,20 @@ Partial Public Class OrderInputForm
         wZeioff = 0.0
         Try
             Select Case PI_TaxProcFl
-                Case Definitions.genmTaxProcFl.DenUti
+                Case FKDef.genmTaxProcFl.DenUti
                     Call COM07_CalcZeiOff(PI_Kin _
                                           , PI_Zeirit _
-                                          , RoundingUtil.Com07_Zeikbn.Uti _
+                                          , Com07.Com07_Zeikbn.Uti _
                                           , PI_TaxHsuFl _
                                           , wZeioff _
                                           , wZei)
 
-                Case Definitions.genmTaxProcFl.DenMeisaiSoto, _
-                     Definitions.genmTaxProcFl.SeiqSoto, _
-                     Definitions.genmTaxProcFl.DenSoto
+                Case FKDef.genmTaxProcFl.DenMeisaiSoto, _
+                     FKDef.genmTaxProcFl.SeiqSoto, _
+                     FKDef.genmTaxProcFl.DenSoto
                     Call COM07_CalcZeiOff(PI_Kin _
                                           , PI_Zeirit _
-                                          , RoundingUtil.Com07_Zeikbn.Soto _
+                                          , Com07.Com07_Zeikbn.Soto _
                                           , PI_TaxHsuFl _
                                           , wZeioff _
                                           , wZei)
@@ -579,7 +579,7 @@ Partial Public Class OrderInputForm
                 ReDim m_ZaikoChecked(0)
                 For ii As Integer = 0 To m_JyuNew.HikiateZaiko.Count - 1
                     ' Lines marked for deletion are not checked.
-                    If Not (m_JyuNew.HikiateZaiko(ii).KousinSiji = OrderClass.ChangeInstructionKind.Del) Then
+                    If Not (m_JyuNew.HikiateZaiko(ii).KousinSiji = CLS_D06_Jyu.enmKouSiji.Del) Then
                         With m_JyuNew.HikiateZaiko(ii)
                             wRet = ZaikoCheck(.JYU_NOUKI_YMD _
                                               , .SOUKO_CD _
@@ -596,7 +596,7 @@ Partial Public Class OrderInputForm
                                 , 200
                                 ' Each warning line asks separately, and only Yes moves on to the
                                 ' next line.
-                                If gunyCHECK_ZAIKO = Definitions.genmCheck3Type.Warning Then
+                                If gunyCHECK_ZAIKO = FKDef.genmCheck3Type.Warning Then
                                     'ワーニングの場合（勝手に検査する設定の場合でタブが非表示になる場合でもワーニングは出す）
                                     'エラーのある最初の項目にカーソルを移動する
                                     wErrRow = m_JyuNew.HikiateZaiko(ii).LINE_NO + m_SpdInfo.Fld(4).Dan
@@ -668,7 +668,7 @@ Partial Public Class OrderInputForm
 
                 .TaskType = bgKousinType.DataInsert
                 ' The stamp comes from the server clock, not the client's.
-                .MntYmd = SystemFlags.gcnnMain.GetSvrTime(False)
+                .MntYmd = FK01.gcnnMain.GetSvrTime(False)
             End With
 
             Call m_BgKick.Initialize()

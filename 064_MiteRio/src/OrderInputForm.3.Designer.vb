@@ -1,5 +1,5 @@
 Partial Class OrderInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     Friend WithEvents txtTelNo As Ctl_GcColorText
     Friend WithEvents lblTelNo_Title As Label

@@ -4,7 +4,7 @@ Imports System.ComponentModel
 Imports System.Windows.Forms
 
 Partial Public Class OrderInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 
     'ItemSearchから引っ張って来た得意先マスタ情報を別に保持する
@@ -17,7 +17,7 @@ Partial Public Class OrderInputForm
     Private Sub txtTokskCd_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles txtTokskCd.Validating
         If CType(txtTokskCd, EditBase).Modified Then
             If txtTokskCd.Text <> "" Then
-                If GetTokskStruct(txtTokskCd.Text, "", MasterDefinitions.defFindSiyoKbn.SiyoOn) = 0 Then
+                If GetTokskStruct(txtTokskCd.Text, "", MstDef.defFindSiyoKbn.SiyoOn) = 0 Then
                     With m_Toksk
                         txtTokskCd.Text = .CD
                         txtTokskNm1.Text = .NM1.Trim
@@ -82,7 +82,7 @@ Partial Public Class OrderInputForm
 
                 ' The question is only asked when this flag is on. Otherwise blnMeisaiNounyu stays
                 ' False and ResetKjnDate leaves the detail dates alone.
-                If SystemFlags.gkinoJYU_USE_NOUKIMEISAI Then
+                If FK01.gkinoJYU_USE_NOUKIMEISAI Then
 
                     'ヘッダーの納期がクリアなのか、変更なのかで表示メッセージの内容を変更する
                     strMsg = "変更"
@@ -230,16 +230,16 @@ Partial Public Class OrderInputForm
 
                 ' A non-zero result (dialog cancelled or nothing chosen) leaves every field
                 ' unchanged.
-                If ItemSearch.FK02_Search_Tanto(txtTanCd.Text, True, ItemSearch.UsageFlag.SiyoOn, "", m_sKnskInitJigyouCd) <> 0 Then
+                If FK02.FK02_Search_Tanto(txtTanCd.Text, True, FK02.FK02Siyokbn.SiyoOn, "", m_sKnskInitJigyouCd) <> 0 Then
 
                 Else
                     ' The codes are compared before the text is overwritten, so the update button
                     ' is enabled only when a different code was picked.
-                    If txtTanCd.Text <> ItemSearch.gusrFK02_Tanto.TAN_CD Then
+                    If txtTanCd.Text <> FK02.gusrFK02_Tanto.TAN_CD Then
                         ChangeKosinBtnStateToCanUse()       '更新可能とする
                     End If
 
-                    m_Tanto = ItemSearch.gusrFK02_Tanto
+                    m_Tanto = FK02.gusrFK02_Tanto
 
                     With m_Tanto
                         txtTanCd.Text = .TAN_CD
@@ -259,7 +259,7 @@ Partial Public Class OrderInputForm
 
                 e.Handled = True
                 ' Enter moves focus forward, and Shift+Enter moves it backward.
-                FocusHelper.SetFocusToNextControl(Me, CType(sender, Control), Not e.Shift, CType(sender, Control).TabStop, True)
+                Com09.SetFocusToNextControl(Me, CType(sender, Control), Not e.Shift, CType(sender, Control).TabStop, True)
 
         End Select
     End Sub
@@ -276,9 +276,9 @@ Partial Public Class OrderInputForm
         If CType(txtTanCd, EditBase).Modified = True Then
             If txtTanCd.Text <> "" Then
                 'ここでKNSK_INIT_KANRI_TANTOは任意！
-                If ItemSearch.FK02_Search_Tanto(txtTanCd.Text, False, ItemSearch.UsageFlag.SiyoOn, "", "") = 0 Then
+                If FK02.FK02_Search_Tanto(txtTanCd.Text, False, FK02.FK02Siyokbn.SiyoOn, "", "") = 0 Then
 
-                    m_Tanto = ItemSearch.gusrFK02_Tanto
+                    m_Tanto = FK02.gusrFK02_Tanto
 
                     With m_Tanto
                         txtTanCd.Text = .TAN_CD
@@ -328,27 +328,27 @@ Partial Public Class OrderInputForm
                 JoukenDate.Initialize()
 
                 '検索条件の設定
-                Select Case SystemFlags.gunyKNSK_INIT_URI_NOUNYU
+                Select Case FK01.gunyKNSK_INIT_URI_NOUNYU
 
-                    Case Definitions.genmKnskInitUriNounyu.TanJigyou
+                    Case FKDef.genmKnskInitUriNounyu.TanJigyou
                         JoukenDate.JigyouCd = m_Tanto.JIGYOU_CD
 
-                    Case Definitions.genmKnskInitUriNounyu.Toksk
+                    Case FKDef.genmKnskInitUriNounyu.Toksk
                         JoukenDate.TokskCd = txtTokskCd.Text
 
                 End Select
 
 
-                ItemSearch.gusrFK02_NounyuCdTop = sTopValue
-                intRtn = ItemSearch.FK02_Search_Nounyusaki(JoukenDate.TokskCd, _
-                                                       txtNounyuCd.Text, True, ItemSearch.UsageFlag.SiyoOn, JoukenDate.JigyouCd)
+                FK02.gusrFK02_NounyuCdTop = sTopValue
+                intRtn = FK02.FK02_Search_Nounyusaki(JoukenDate.TokskCd, _
+                                                       txtNounyuCd.Text, True, FK02.FK02Siyokbn.SiyoOn, JoukenDate.JigyouCd)
 
                 If intRtn = 0 Then
-                    If txtNounyuCd.Text <> ItemSearch.gusrFK02_Nounyu.NOUNYU_CD Then
+                    If txtNounyuCd.Text <> FK02.gusrFK02_Nounyu.NOUNYU_CD Then
                         ChangeKosinBtnStateToCanUse()       '更新可能とする
                     End If
 
-                    With ItemSearch.gusrFK02_Nounyu
+                    With FK02.gusrFK02_Nounyu
                         txtNounyuCd.Text = .NOUNYU_CD
                         CType(txtNounyuCd, EditBase).Modified = False
                         txtNounyuNm1.Text = .NOUNYU_NM1
@@ -356,7 +356,7 @@ Partial Public Class OrderInputForm
 
                         ' Address fields are filled only when this flag is on. When it is off they
                         ' keep whatever they held.
-                        If SystemFlags.gkinoJYU_USE_NOUNYUSAKIADR Then
+                        If FK01.gkinoJYU_USE_NOUNYUSAKIADR Then
                             txtPostNo.Text = .POST_NO
                             txtAdr1.Text = .ADR1
                             txtAdr2.Text = .ADR2
@@ -369,7 +369,7 @@ Partial Public Class OrderInputForm
             Case Keys.Enter
 
                 e.Handled = True
-                FocusHelper.SetFocusToNextControl(Me, CType(sender, Control), Not e.Shift, CType(sender, Control).TabStop, True)
+                Com09.SetFocusToNextControl(Me, CType(sender, Control), Not e.Shift, CType(sender, Control).TabStop, True)
 
         End Select
     End Sub
@@ -380,14 +380,14 @@ Partial Public Class OrderInputForm
             If txtNounyuCd.Text <> "" Then
                 ' Typed codes are checked with no customer or business filter, so a code the F4
                 ' dialog would hide can still be accepted here.
-                If ItemSearch.FK02_Search_Nounyusaki("", txtNounyuCd.Text, False, ItemSearch.UsageFlag.SiyoOn, "") = 0 Then
-                    With ItemSearch.gusrFK02_Nounyu
+                If FK02.FK02_Search_Nounyusaki("", txtNounyuCd.Text, False, FK02.FK02Siyokbn.SiyoOn, "") = 0 Then
+                    With FK02.gusrFK02_Nounyu
 
                         txtNounyuCd.Text = .NOUNYU_CD
                         txtNounyuNm1.Text = .NOUNYU_NM1
                         txtNounyuNm2.Text = .NOUNYU_NM2
 
-                        If SystemFlags.gkinoJYU_USE_NOUNYUSAKIADR Then
+                        If FK01.gkinoJYU_USE_NOUNYUSAKIADR Then
 
                             txtPostNo.Text = .POST_NO
                             txtAdr1.Text = .ADR1     '納入先住所
@@ -444,14 +444,14 @@ Partial Public Class OrderInputForm
                 If CType(txtTekiCd, EditBase).ReadOnly = True Then Exit Sub
 
                 e.Handled = True
-                intRtn = ItemSearch.FK02_Search_Tekiyou(txtTekiCd.Text, True)
+                intRtn = FK02.FK02_Search_Tekiyou(txtTekiCd.Text, True)
 
                 If intRtn = 0 Then
-                    If txtTekiCd.Text <> ItemSearch.gusrFK02_Tekiyou.TEKI_CD Then
+                    If txtTekiCd.Text <> FK02.gusrFK02_Tekiyou.TEKI_CD Then
                         ChangeKosinBtnStateToCanUse()       '更新可能とする
                     End If
 
-                    With ItemSearch.gusrFK02_Tekiyou
+                    With FK02.gusrFK02_Tekiyou
                         txtTekiCd.Text = .TEKI_CD
                         CType(txtTekiCd, EditBase).Modified = False
                         txtTekiNm1.Text = .TEKI_NM1
@@ -462,7 +462,7 @@ Partial Public Class OrderInputForm
             Case Keys.Enter
 
                 e.Handled = True
-                FocusHelper.SetFocusToNextControl(Me, CType(sender, Control), Not e.Shift, CType(sender, Control).TabStop, True)
+                Com09.SetFocusToNextControl(Me, CType(sender, Control), Not e.Shift, CType(sender, Control).TabStop, True)
 
         End Select
     End Sub
@@ -472,8 +472,8 @@ Partial Public Class OrderInputForm
             ' An empty code leaves the descriptions as they are, unlike the customer and staff
             ' fields.
             If txtTekiCd.Text <> "" Then
-                If ItemSearch.FK02_Search_Tekiyou(txtTekiCd.Text, False) = 0 Then
-                    With ItemSearch.gusrFK02_Tekiyou
+                If FK02.FK02_Search_Tekiyou(txtTekiCd.Text, False) = 0 Then
+                    With FK02.gusrFK02_Tekiyou
                         txtTekiCd.Text = .TEKI_CD
                         txtTekiNm1.Text = .TEKI_NM1
                         txtTekiNm2.Text = .TEKI_NM2
@@ -490,14 +490,14 @@ Partial Public Class OrderInputForm
 
     Private Sub radGenkakeFl_Click(sender As Object, e As EventArgs) Handles radGenkakeFl_Cash.Click, radGenkakeFl_Kake.Click
         Dim sMsg As String = ""
-        Dim NewGenkakeFl As Definitions.genmGenKakeFl
+        Dim NewGenkakeFl As FKDef.genmGenKakeFl
         Dim blnRet As Boolean = False
 
         Try
             If CType(sender, Control).Name = radGenkakeFl_Cash.Name Then
-                NewGenkakeFl = Definitions.genmGenKakeFl.Cash
+                NewGenkakeFl = FKDef.genmGenKakeFl.Cash
             Else
-                NewGenkakeFl = Definitions.genmGenKakeFl.Kake
+                NewGenkakeFl = FKDef.genmGenKakeFl.Kake
             End If
 
             ' Choosing the option that is already set counts as success, so no rebuild is done and
@@ -518,11 +518,11 @@ Partial Public Class OrderInputForm
             ChangeVisible_cboDenkuList(m_Target.GENKAKE_FL)
 
             Select Case m_Target.GENKAKE_FL
-                Case Definitions.genmGenKakeFl.Cash
-                    m_nInitDenkuIdx = SlipMaster.FK07_GetDenkuIdx(m_DenkuJyu, "420")
+                Case FKDef.genmGenKakeFl.Cash
+                    m_nInitDenkuIdx = FK07.FK07_GetDenkuIdx(m_DenkuJyu, "420")
 
                 Case Else
-                    m_nInitDenkuIdx = SlipMaster.FK07_GetDenkuIdx(m_DenkuJyu, "410")
+                    m_nInitDenkuIdx = FK07.FK07_GetDenkuIdx(m_DenkuJyu, "410")
 
             End Select
 
@@ -584,10 +584,10 @@ Partial Public Class OrderInputForm
                     m_Target.MEMO = MDL_Main.g_sMemo
                     If m_Target.MEMO.Trim = "" Then
                         Me.btnMemo.Text = "メモ 無"
-                        Me.btnMemo.BackColor = ControlDefaults.btnColorMemoOff
+                        Me.btnMemo.BackColor = CtlDef.btnColorMemoOff
                     Else
                         Me.btnMemo.Text = "メモ 有"
-                        Me.btnMemo.BackColor = ControlDefaults.btnColorMemoOn
+                        Me.btnMemo.BackColor = CtlDef.btnColorMemoOn
                     End If
                     ' CR and LF are each turned into a space, so a CRLF becomes two spaces and the
                     ' label stays on one line.
@@ -601,7 +601,7 @@ Partial Public Class OrderInputForm
             frmMemo = Nothing
 
             ' Focus moves on whether the dialog was confirmed or cancelled.
-            FocusHelper.SetFocusToNextControl(Me, Me.btnMemo, True, True, True)
+            Com09.SetFocusToNextControl(Me, Me.btnMemo, True, True, True)
 
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
@@ -634,7 +634,7 @@ Partial Public Class OrderInputForm
             If .Enabled Then
                 .BackColor = Color.Transparent
             Else
-                .BackColor = ControlDefaults.lockedBackColor
+                .BackColor = CtlDef.lockedBackColor
             End If
         End With
     End Sub
@@ -669,7 +669,7 @@ Partial Public Class OrderInputForm
                     End If
                 Case Keys.Enter
                     e.Handled = True
-                    FocusHelper.SetFocusToNextControl(Me, CType(sender, Control), Not e.Shift, CType(sender, Control).TabStop, True)
+                    Com09.SetFocusToNextControl(Me, CType(sender, Control), Not e.Shift, CType(sender, Control).TabStop, True)
             End Select
 
         Catch ex As Exception
@@ -691,8 +691,8 @@ Partial Public Class OrderInputForm
                 ' Only these two modes add the tax into lblGokeiKin. Example: KIN 10000 with 1000
                 ' entered shows 11000. Other modes leave the label alone.
                 Select Case m_Target.TAX_PROC_FL
-                    Case Definitions.genmTaxProcFl.DenSoto,
-                         Definitions.genmTaxProcFl.DenMeisaiSoto
+                    Case FKDef.genmTaxProcFl.DenSoto,
+                         FKDef.genmTaxProcFl.DenMeisaiSoto
                         Me.SetNumericLabelText(Me.lblGokeiKin, m_BdTotal.KIN + CDec(txtZeiSum.Value), "")
                 End Select
 
@@ -780,7 +780,7 @@ Partial Public Class OrderInputForm
 
         ' While a dropdown list is open, keys stay with that list. Only keys for a closed control
         ' that nothing has handled yet go to the grid key handling.
-        If ControlDefaults.GetCustomControlIsDroppedDown(sender) = False Then
+        If CtlDef.GetCustomControlIsDroppedDown(sender) = False Then
             If e.Handled = False Then
                 FncItiranKeyDown(sender, e)
             Else

@@ -12,10 +12,10 @@ Imports CustomSpreadColumn
 Imports System.IO
 Imports System.ComponentModel
 
-Imports MiteRio.SystemFlags
+Imports MiteRio.FK01
 
 Partial Public Class OrderInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' データの更新処理（コマンドボタン「更新」処理）【D06受注】
@@ -85,11 +85,11 @@ Partial Public Class OrderInputForm
             ' ********
             '   在庫チェックの実施
             ' HikiateZaikoに入っているものを取り出し、チェックを行う
-            If (gunyCHECK_ZAIKO <> genmCheck3Type.None) Then
+            If (gunyCHECK_ZAIKO <> genmCheck3Type.Nasi) Then
                 ReDim m_ZaikoChecked(0)
                 For ii As Integer = 0 To m_JyuNew.HikiateZaiko.Count - 1
                     ' 削除（「在庫数ゼロ」）になっていたらチェックは不要
-                    If (m_JyuNew.HikiateZaiko(ii).KousinSiji <> OrderClass.ChangeInstructionKind.Del) Then
+                    If (m_JyuNew.HikiateZaiko(ii).KousinSiji <> CLS_D06_Jyu.enmKouSiji.Del) Then
                         With m_JyuNew.HikiateZaiko(ii)
                             ret = ZaikoCheck( _
                                     .JYU_NOUKI_YMD, .SOUKO_CD, .SOUKO_RM, .HIN_CD, .SUNPOU_1, .SUNPOU_2, .SUNPOU_3, .SUNPOU_4, _
@@ -171,7 +171,7 @@ Partial Public Class OrderInputForm
 
             ' Written after all checks and confirmation but before the save starts, so the log
             ' entry exists even if the background save later fails.
-            SystemFlags.FK01_WriteOpeLog("修正", "" _
+            FK01.FK01_WriteOpeLog("修正", "" _
                     & "受注No: " + OrderNoEditor.Text _
                     & ", 得意先コード: " + txtTokskCd.Text _
                     & ", 伝票日付: " + txtDenYmd.Text.Trim _
@@ -184,10 +184,10 @@ Partial Public Class OrderInputForm
             '同時発注：'＊'デフォルト条件設定
             If m_KanrenExist.HtuHdBd = False _
                     AndAlso m_KanrenExist.SirHdBd = False _
-                    AndAlso SystemFlags.gkinoJYU_USE_DOJIHTU = True _
-                    AndAlso SystemFlags.gkinoHTU_USE_JYUNO = True _
+                    AndAlso FK01.gkinoJYU_USE_DOJIHTU = True _
+                    AndAlso FK01.gkinoHTU_USE_JYUNO = True _
             Then
-                If SystemFlags.FK01_Kengen_CanAdd(_permissionKind) Then
+                If FK01.FK01_Kengen_CanAdd(_permissionKind) Then
                     If _sameSlipSuppliers.Length > 1 Then
                         _simultaneousShipType = DoujiHtuType.EachSirsk
                     End If
@@ -197,7 +197,7 @@ Partial Public Class OrderInputForm
 
             '同時発注：'修正　変更後	'＊'デフォルト条件設定
             If _simultaneousShipType = OrderInputForm.DoujiHtuType.None Then
-                If SystemFlags.FK01_Kengen_CanEdit(_permissionKind) Then
+                If FK01.FK01_Kengen_CanEdit(_permissionKind) Then
                     If (m_DoujiEditHtu.Length > 1) Then
                         _simultaneousShipType = DoujiHtuType.DoujiEditHtu
                     ElseIf (_sameSlipSuppliers.Length > 1) Then
@@ -211,7 +211,7 @@ Partial Public Class OrderInputForm
                 .Initialize()
                 .TaskType = bgKousinType.DataUpdate
                 ' Uses the server clock, not the local PC time.
-                .MntYmd = SystemFlags.gcnnMain.GetSvrTime(False)
+                .MntYmd = FK01.gcnnMain.GetSvrTime(False)
             End With
             m_BgKick.Initialize()
 
@@ -278,7 +278,7 @@ Partial Public Class OrderInputForm
             ' *********************************
             '  メイン処理
             ' 構造体（or データベースの値）を直接変更している。
-            m_JyuOld.KousinSiji = OrderClass.ChangeInstructionKind.Del
+            m_JyuOld.KousinSiji = CLS_D06_Jyu.enmKouSiji.Del
 
             ' True is passed here, unlike the update path.
             ret = ReadZaikoHikiateToList(strErrMsg, True)
@@ -347,7 +347,7 @@ Partial Public Class OrderInputForm
                 Exit Sub
             End If
 
-            SystemFlags.FK01_WriteOpeLog("削除", "" _
+            FK01.FK01_WriteOpeLog("削除", "" _
                 & "受注No: " + OrderNoEditor.Text _
                 & ", 得意先コード: " + txtTokskCd.Text _
                 & ", 伝票日付: " + txtDenYmd.Text.Trim _
@@ -356,7 +356,7 @@ Partial Public Class OrderInputForm
             _simultaneousShipType = DoujiHtuType.None
 
             '同時発注：'追加のケースとは大きく異なる。
-            If SystemFlags.FK01_Kengen_CanDelete(_permissionKind) = True _
+            If FK01.FK01_Kengen_CanDelete(_permissionKind) = True _
                     AndAlso m_DoujiDeleteHtuDataNo.Length > 1 Then
                 _simultaneousShipType = DoujiHtuType.DoujiDeleteHtu
             End If
@@ -365,7 +365,7 @@ Partial Public Class OrderInputForm
             With m_BgKousin
                 .Initialize()
                 .TaskType = bgKousinType.DataDelete
-                .MntYmd = SystemFlags.gcnnMain.GetSvrTime(False)
+                .MntYmd = FK01.gcnnMain.GetSvrTime(False)
             End With
             m_BgKick.Initialize()
 
@@ -457,7 +457,7 @@ Partial Public Class OrderInputForm
                 .TEKI_NM2 = Me.txtTekiNm2.Text
                 .MEMO = m_Target.MEMO
                 '電帳法対応 ADD START
-                If (SystemFlags.gunyWEB_REPORT_OPTION = genmWebReportOption.Ari) _
+                If (FK01.gunyWEB_REPORT_OPTION = genmWebReportOption.Ari) _
                         AndAlso (Me.chkDenchoUpload.Checked = True) Then
                     .FILE_PATH = Path.GetFileName(Me.lblFilePath.Text.Trim)
                 Else
@@ -480,7 +480,7 @@ Partial Public Class OrderInputForm
                         .JDATA_NO = 0
                         .JYU_NO = Me.OrderNoEditor.Text
                         .CNTER_Tok = m_Toksk.CNTER
-                        .KousinSiji = OrderClass.ChangeInstructionKind.Add
+                        .KousinSiji = CLS_D06_Jyu.enmKouSiji.Add
                         '伝票番号の内部採番が設定されている場合
                         If m_Saiban.SAIBANHOU <> genmSaibanHou.Nyuryoku Then
                             .IsGetNewDenNo = True       '新規伝票採番
@@ -490,7 +490,7 @@ Partial Public Class OrderInputForm
                     Case MyMode.Edit3
                         .JDATA_NO = m_JyuOld.JDATA_NO
                         .JYU_NO = m_JyuOld.JYU_NO
-                        .KousinSiji = OrderClass.ChangeInstructionKind.Upd
+                        .KousinSiji = CLS_D06_Jyu.enmKouSiji.Upd
                         '伝票番号の内部採番が設定されている場合
                         '＆DB上の伝票番号が空なら
                         If (m_Saiban.SAIBANHOU <> genmSaibanHou.Nyuryoku) AndAlso (m_JyuOld.JYU_NO = "") Then

@@ -1,5 +1,5 @@
 Partial Public Class OrderInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "Spread→List"
     ''' <summary>
@@ -19,7 +19,7 @@ Partial Public Class OrderInputForm
         Dim wStrDate As String          '納期
         Dim wLngSeq As Integer          '明細SEQ
         Dim pP_RowS As Integer          '元データのスプレッドに相当する行位置
-        Dim wBd As New OrderClass.OrderDetail        '明細１行分
+        Dim wBd As New CLS_D06_Jyu.gtypJyuBd        '明細１行分
 
         Try
 
@@ -197,15 +197,15 @@ Partial Public Class OrderInputForm
                     ' existing line is marked for update, whether or not anything in it changed.
                     If wLngSeq = 0 Then
                         If wBd.DelChk Then
-                            wBd.KousinSiji = OrderClass.ChangeInstructionKind.Skip
+                            wBd.KousinSiji = CLS_D06_Jyu.enmKouSiji.Skip
                         Else
-                            wBd.KousinSiji = OrderClass.ChangeInstructionKind.Add
+                            wBd.KousinSiji = CLS_D06_Jyu.enmKouSiji.Add
                         End If
                     Else
                         If wBd.DelChk Then
-                            wBd.KousinSiji = OrderClass.ChangeInstructionKind.Del
+                            wBd.KousinSiji = CLS_D06_Jyu.enmKouSiji.Del
                         Else
-                            wBd.KousinSiji = OrderClass.ChangeInstructionKind.Upd
+                            wBd.KousinSiji = CLS_D06_Jyu.enmKouSiji.Upd
                         End If
                     End If
                     m_JyuNew.Bd.Add(wBd)

@@ -4,7 +4,7 @@ Option Explicit On
 Imports System.IO
 
 Partial Public Class OrderInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "チェック"
     ''' <summary>
@@ -50,10 +50,10 @@ Partial Public Class OrderInputForm
                 Exit Function
             End If
 
-            Dim Jyuhtus As New List(Of OrderClass.OrderHeader)
+            Dim Jyuhtus As New List(Of CLS_D06_Jyu.gtypJyuHd)
 
             '受注No
-            If m_Mode = MyMode.Add2 AndAlso m_Saiban.SAIBANHOU = Definitions.genmSaibanHou.Nyuryoku Then
+            If m_Mode = MyMode.Add2 AndAlso m_Saiban.SAIBANHOU = FKDef.genmSaibanHou.Nyuryoku Then
                 If OrderNoEditor.Text = "" Then
                     PO_FocusCtl = OrderNoEditor
                     PO_ErrMsg = "受注Noを入力して下さい。"
@@ -97,13 +97,13 @@ Partial Public Class OrderInputForm
                 If Trim(gunyINP_MIN_YMD_JYUHTU) <> "" AndAlso gunyINP_MIN_YMD_JYUHTU > m_JyuOld.DEN_YMD Then
                     PO_FocusCtl = txtDenYmd
                     PO_ErrMsg = "変更前データの受注日が受発注入力可能年月日自(" &
-                        DateFormatter.ToYMDFormat(gunyINP_MIN_YMD_JYUHTU, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD) & ")より前のため、変更・削除できません"
+                        Com06.ToYMDFormat(gunyINP_MIN_YMD_JYUHTU, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")より前のため、変更・削除できません"
                     Exit Function
                 End If
                 If Trim(gunyINP_MAX_YMD_JYUHTU) <> "" AndAlso m_JyuOld.DEN_YMD > gunyINP_MAX_YMD_JYUHTU Then
                     PO_FocusCtl = txtDenYmd
                     PO_ErrMsg = "変更前データの受注日が受発注入力可能年月日至(" &
-                        DateFormatter.ToYMDFormat(gunyINP_MAX_YMD_JYUHTU, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD) & ")を超えているため、変更・削除できません"
+                        Com06.ToYMDFormat(gunyINP_MAX_YMD_JYUHTU, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")を超えているため、変更・削除できません"
                     Exit Function
                 End If
 
@@ -119,13 +119,13 @@ Partial Public Class OrderInputForm
             '受発注入力OKかチェック追加　2013/4/25
             If Trim(gunyINP_MIN_YMD_JYUHTU) <> "" AndAlso gunyINP_MIN_YMD_JYUHTU > txtDenYmd.Text Then
                 PO_FocusCtl = txtDenYmd
-                PO_ErrMsg = "受注日には、受発注入力可能年月日自(" & DateFormatter.ToYMDFormat(gunyINP_MIN_YMD_JYUHTU, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD) & ")以降の日付のみ入力可能です。"
+                PO_ErrMsg = "受注日には、受発注入力可能年月日自(" & Com06.ToYMDFormat(gunyINP_MIN_YMD_JYUHTU, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")以降の日付のみ入力可能です。"
                 Exit Function
             End If
 
             If Trim(gunyINP_MAX_YMD_JYUHTU) <> "" AndAlso txtDenYmd.Text > gunyINP_MAX_YMD_JYUHTU Then
                 PO_FocusCtl = txtDenYmd
-                PO_ErrMsg = "受注日には、入力可能年月日至(" & DateFormatter.ToYMDFormat(gunyINP_MAX_YMD_JYUHTU, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD) & ")以下の日付のみ入力可能です。"
+                PO_ErrMsg = "受注日には、入力可能年月日至(" & Com06.ToYMDFormat(gunyINP_MAX_YMD_JYUHTU, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")以下の日付のみ入力可能です。"
                 Exit Function
             End If
 
@@ -149,7 +149,7 @@ Partial Public Class OrderInputForm
                 Exit Function
             End If
 
-            If SystemFlags.gunyWEB_REPORT_OPTION = Definitions.genmWebReportOption.Ari AndAlso chkDenchoUpload.Checked AndAlso lblFilePath.Text <> "" Then
+            If FK01.gunyWEB_REPORT_OPTION = FKDef.genmWebReportOption.Ari AndAlso chkDenchoUpload.Checked AndAlso lblFilePath.Text <> "" Then
                 Dim finfo As New System.IO.FileInfo(lblFilePath.Text)
                 ' The / operator divides as floating point, so this is the size in MiB, and only
                 ' sizes strictly above 20 are rejected. For example, 20,971,520 bytes is exactly
@@ -181,7 +181,7 @@ Partial Public Class OrderInputForm
                 ' when the last row is located below.
                 If (Not m_JyuNew.Bd(i).DelChk) Then
 
-                    K = SlipMaster.FK07_GetDenkuIdx(m_DenkuJyu, m_JyuNew.Bd(i).DENKU_CD)
+                    K = FK07.FK07_GetDenkuIdx(m_DenkuJyu, m_JyuNew.Bd(i).DENKU_CD)
 
                     With m_SpdInfo
                         insuRok = SpdComm.GetCellState_Editable(spd1_Main, j + .Fld(20).Dan, .Fld(20).Retu)
@@ -195,7 +195,7 @@ Partial Public Class OrderInputForm
 
                     '伝区の現掛区分に合っているかチェック
                     Select Case m_DenkuJyu(K).GENKAKE_FL
-                        Case Definitions.genmGenKakeFl.All
+                        Case FKDef.genmGenKakeFl.None
                         Case m_Target.GENKAKE_FL
 
                         Case Else
@@ -220,7 +220,7 @@ Partial Public Class OrderInputForm
                     End Select
 
                     If m_JyuNew.Bd(i).HIN_CD.Trim <> "" Then
-                        rtn = ItemSearch.FK02_Search_Hin(m_JyuNew.Bd(i).HIN_CD, False, ItemSearch.UsageFlag.SiyoAll, "", "", "", 0, 0, 0, 0, 0, 0, 0)
+                        rtn = FK02.FK02_Search_Hin(m_JyuNew.Bd(i).HIN_CD, False, FK02.FK02Siyokbn.SiyoAll, "", "", "", 0, 0, 0, 0, 0, 0, 0)
                         If rtn <> 0 Then
                             PO_ErrRow = j + m_SpdInfo.Fld(4).Dan
                             PO_ErrCol = m_SpdInfo.Fld(4).Retu
@@ -232,7 +232,7 @@ Partial Public Class OrderInputForm
                             Exit Function
                         Else
                             '商品自体は仕入経費用=1なら受注時エラー
-                            If ItemSearch.gusrFK02_Hin.SYOKEIHI_FL = 1 Then
+                            If FK02.gusrFK02_Hin.SYOKEIHI_FL = 1 Then
                                 PO_ErrRow = j + m_SpdInfo.Fld(4).Dan
                                 PO_ErrCol = m_SpdInfo.Fld(4).Retu
                                 PO_ErrMsg = "この商品コードは仕入経費用商品のため、受注・売上伝票では入力できません。"
@@ -263,9 +263,9 @@ Partial Public Class OrderInputForm
                     End If
 
                     '倉庫指定が必要な明細行があればエラーにする
-                    If gunyUSE_SOUKO = Definitions.genmKyokaKbn.Ari AndAlso m_JyuNew.Bd(i).Hin_ZAIKO_YOUHI = Definitions.genmZaikoYouhi.Need _
+                    If gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari AndAlso m_JyuNew.Bd(i).Hin_ZAIKO_YOUHI = FKDef.genmZaikoYouhi.Need _
                     AndAlso m_JyuNew.Bd(i).SOUKO_CD.Trim = "" AndAlso m_JyuNew.Bd(i).CHOKUSO_FL = 0 _
-                    AndAlso m_JyuNew.Bd(i).CUT_KBN <> Definitions.genmCutTnkKbn.CutOnly Then
+                    AndAlso m_JyuNew.Bd(i).CUT_KBN <> FKDef.genmCutTnkKbn.CutOnly Then
                         Select Case Trim(m_JyuNew.Bd(i).DENKU_CD)
                             Case "410", "420"
                                 PO_ErrRow = j + m_SpdInfo.Fld(22).Dan
@@ -276,7 +276,7 @@ Partial Public Class OrderInputForm
                     End If
 
                     'LOT商品は仕入先の指定をクリアしてください
-                    If m_JyuNew.Bd(i).Hin_LOT_FL = Definitions.genmLotFl.LOT AndAlso m_JyuNew.Bd(i).SIRSK_CD.Trim <> "" _
+                    If m_JyuNew.Bd(i).Hin_LOT_FL = FKDef.genmLotFl.LOT AndAlso m_JyuNew.Bd(i).SIRSK_CD.Trim <> "" _
                         AndAlso m_JyuNew.Bd(i).CHOKUSO_FL = 0 Then
                         PO_ErrRow = j + m_SpdInfo.Fld(37).Dan
                         PO_ErrCol = m_SpdInfo.Fld(37).Retu
@@ -303,7 +303,7 @@ Partial Public Class OrderInputForm
                         For Kazei As Integer = 0 To m_KazeiUri.Length - 1
                             If m_JyuNew.Bd(i).KAZEI_CD = m_KazeiUri(Kazei).KAZEI Then
                                 kSekou = m_KazeiUri(Kazei).MinSEKOU
-                                If m_KazeiUri(Kazei).SIYO_KBN = Definitions.genmSiyoKbn.SiyoOn Then
+                                If m_KazeiUri(Kazei).SIYO_KBN = FKDef.genmSiyoKbn.SiyoOn Then
                                     'データがあって使用区分がON
                                     Fflag = True
                                 Else
@@ -349,7 +349,7 @@ Partial Public Class OrderInputForm
                             Exit Function
                         End If
                         '税処理区分"税計算なし"なら課税対象の課税区分は登録不可
-                        If m_Target.TAX_PROC_FL = Definitions.genmTaxProcFl.Nasi AndAlso m_JyuNew.Bd(i).ZEIRIT <> 0 Then
+                        If m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.Nasi AndAlso m_JyuNew.Bd(i).ZEIRIT <> 0 Then
                             PO_ErrRow = j + m_SpdInfo.Fld(40).Dan
                             PO_ErrCol = m_SpdInfo.Fld(40).Retu
                             PO_ErrMsg = "税処理区分が「税計算なし」の場合は課税対象の税区分を登録できません。"
@@ -367,7 +367,7 @@ Partial Public Class OrderInputForm
                             ' value above 0, and Plus flags a value below 0. Any other sign flags
                             ' every non-zero value. Zero always passes under Plus and Minus; for
                             ' example, under Plus a quantity of -3 is flagged and 0 is not.
-                            Case Definitions.genmFugo.Minus
+                            Case FKDef.genmFugoHenkan.Minus
                                 strWkFugo = "-"
                                 ' Only editable cells are checked, so a locked quantity, weight or
                                 ' length never raises the sign question, whatever it holds.
@@ -387,7 +387,7 @@ Partial Public Class OrderInputForm
                                         Wkflg = True
                                     End If
                                 End If
-                            Case Definitions.genmFugo.Plus
+                            Case FKDef.genmFugoHenkan.Plus
                                 strWkFugo = "+"
                                 If insuRok Then 'チェック行なら
                                     If m_JyuNew.Bd(i).INSU < 0 Then
@@ -427,7 +427,7 @@ Partial Public Class OrderInputForm
 
                         '単価・原単価
                         Select Case m_DenkuJyu(K).TANKA_FUGO
-                            Case Definitions.genmFugo.Minus
+                            Case FKDef.genmFugoHenkan.Minus
                                 strWkTankaFugo = "-"
                                 If genTankaRok Then 'チェック行なら
                                     If m_JyuNew.Bd(i).GENTANKA > 0 Then
@@ -439,7 +439,7 @@ Partial Public Class OrderInputForm
                                         Wkflg = True
                                     End If
                                 End If
-                            Case Definitions.genmFugo.Plus
+                            Case FKDef.genmFugoHenkan.Plus
                                 strWkTankaFugo = "+"
                                 If genTankaRok Then 'チェック行なら
                                     If m_JyuNew.Bd(i).GENTANKA < 0 Then
@@ -469,7 +469,7 @@ Partial Public Class OrderInputForm
                         ' formed. The amount and cost are then checked against KNG_FUGO directly.
                         If m_DenkuJyu(K).SUR_FUGO = 0 OrElse m_DenkuJyu(K).TANKA_FUGO = 0 Then
                             Select Case m_DenkuJyu(K).KNG_FUGO
-                                Case Definitions.genmFugo.Minus
+                                Case FKDef.genmFugoHenkan.Minus
                                     strWkKngFugo = "-"
 
                                     If genkaRok Then  'チェック行なら
@@ -482,7 +482,7 @@ Partial Public Class OrderInputForm
                                             Wkflg = True
                                         End If
                                     End If
-                                Case Definitions.genmFugo.Plus
+                                Case FKDef.genmFugoHenkan.Plus
                                     strWkKngFugo = "+"
 
                                     If genkaRok Then  'チェック行なら
@@ -511,7 +511,7 @@ Partial Public Class OrderInputForm
                         Else
                             '金額は員数、単価の符号を参照する
                             Select Case m_DenkuJyu(K).KNG_FUGO
-                                Case Definitions.genmFugo.Minus, Definitions.genmFugo.Plus
+                                Case FKDef.genmFugoHenkan.Minus, FKDef.genmFugoHenkan.Plus
                                     '掛け算の結果
                                     If (m_DenkuJyu(K).SUR_FUGO * m_DenkuJyu(K).TANKA_FUGO = 1) Then
                                         'この場合はプラス要素であればOK
@@ -597,9 +597,9 @@ Partial Public Class OrderInputForm
 
                         Case "410", "420"
                             '警告・エラーの場合
-                            If gunyCHECK_GENKAWARE <> Definitions.genmCheck3Type.None Then
+                            If gunyCHECK_GENKAWARE <> FKDef.genmCheck3Type.Nasi Then
                                 If m_JyuNew.Bd(i).GENKA > m_JyuNew.Bd(i).KIN Then
-                                    If gunyCHECK_GENKAWARE = Definitions.genmCheck3Type.Warning Then
+                                    If gunyCHECK_GENKAWARE = FKDef.genmCheck3Type.Warning Then
                                         PO_ErrRow = j + m_SpdInfo.Fld(33).Dan
                                         PO_ErrCol = m_SpdInfo.Fld(33).Retu
                                         Me.Enabled = True
@@ -657,8 +657,8 @@ Partial Public Class OrderInputForm
 
             '与信額チェック
             If _sequenceCustomerInfo.YSN_T_DAY.Trim <> "" OrElse _sequenceCustomerInfo.YSN_R_DAY.Trim <> "" Then
-                If gunyCHECK_YOSINGAKU <> Definitions.genmCheck3Type.None Then
-                    If m_Target.GENKAKE_FL = Definitions.genmGenKakeFl.Kake Then    '現掛区分が「掛取引」
+                If gunyCHECK_YOSINGAKU <> FKDef.genmCheck3Type.Nasi Then
+                    If m_Target.GENKAKE_FL = FKDef.genmGenKakeFl.Kake Then    '現掛区分が「掛取引」
 
                         Dim Saiken As New FK20.typFK20Saiken
                         rtn = GetSaikenInfo(False, Saiken)
@@ -668,7 +668,7 @@ Partial Public Class OrderInputForm
                         ElseIf rtn <> 0 Then
                             Exit Function
                         Else
-                            If gunyJYU_YOSHIN_CHECK = Definitions.genmJyuYousinCheck.urikk Then
+                            If gunyJYU_YOSHIN_CHECK = FKDef.genmJyuYousinCheck.urikk Then
                                 ' The test is strictly greater. With a limit of 1,000,000, a
                                 ' balance of exactly 1,000,000 passes and 1,000,001 triggers. The
                                 ' #,##0 format shows 1234567 as 1,234,567.
@@ -681,11 +681,11 @@ Partial Public Class OrderInputForm
                                     If Saiken.YsnLimDay.Trim = "" Then
                                         TC = "現在の"
                                     Else
-                                        TC = DateFormatter.ToYMDFormat(Saiken.YsnLimDay, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD) & " までの"
+                                        TC = Com06.ToYMDFormat(Saiken.YsnLimDay, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & " までの"
                                     End If
                                     TC = TC & "登録済み伝票の売掛債権額は" & vbCrLf & Format(Saiken.UrikkSaiken, "#,##0") & "円です。"
 
-                                    If gunyCHECK_YOSINGAKU = Definitions.genmCheck3Type.Warning Then
+                                    If gunyCHECK_YOSINGAKU = FKDef.genmCheck3Type.Warning Then
                                         If MessageBox.Show(TC & vbCrLf & vbCrLf &
                                                       "売掛債権が与信限度額を超えています。" & vbCrLf &
                                                       "このまま続行してもよろしいですか？",
@@ -714,12 +714,12 @@ Partial Public Class OrderInputForm
                                     If Saiken.YsnLimDay.Trim = "" Then
                                         TC = "現在の"
                                     Else
-                                        TC = DateFormatter.ToYMDFormat(Saiken.YsnLimDay, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD) & " までの"
+                                        TC = Com06.ToYMDFormat(Saiken.YsnLimDay, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & " までの"
                                     End If
 
                                     TC = TC & "登録済み伝票の営業債権額は" & vbCrLf & Format(Saiken.EigyoSaiken, "#,##0") & "円です。"
 
-                                    If gunyCHECK_YOSINGAKU = Definitions.genmCheck3Type.Warning Then
+                                    If gunyCHECK_YOSINGAKU = FKDef.genmCheck3Type.Warning Then
                                         If MessageBox.Show(TC & vbCrLf & vbCrLf &
                                                       "営業債権額が与信限度額を超えています。" & vbCrLf &
                                                       "このまま続行してもよろしいですか？",

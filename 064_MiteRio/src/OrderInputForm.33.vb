@@ -7,7 +7,7 @@ Imports FarPoint.Win.Spread.CellType
 
 
 Partial Public Class OrderInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "定数、列挙型宣言"
 
@@ -48,7 +48,7 @@ Partial Public Class OrderInputForm
                                  ByVal PI_Sunpou2 As Decimal, _
                                  ByVal PI_Sunpou3 As Decimal, _
                                  ByVal PI_Sunpou4 As Decimal, _
-                                 ByVal PI_SurKanriKbn As Definitions.genmSurKanriKbn, _
+                                 ByVal PI_SurKanriKbn As FKDef.genmSurKanriKbn, _
                                  ByVal PI_NoukiMeisai As String, _
                                  ByRef PO_ErrMsg As String) As Integer
 
@@ -106,12 +106,12 @@ Partial Public Class OrderInputForm
             ' result counts as a pass, with no stock test.
             If kRet = -255 Then
                 GoTo zaikoCheck2_End
-            ElseIf kRet <> cFUNCTION_RET_OK Then
+            ElseIf kRet <> Com01Def.C_OK Then
                 GoTo zaikoCheck2_OK
             End If
 
             ' Weight-managed items are compared by weight, all others by count.
-            If PI_SurKanriKbn = Definitions.genmSurKanriKbn.KanriJur Then
+            If PI_SurKanriKbn = FKDef.genmSurKanriKbn.KanriJur Then
                 strJituJur = Format(typGenZaiko.JituJur, gstrFmtJurSyosuDisp)
                 strYukoJur = Format(typGenZaiko.YukoJur, gstrFmtJurSyosuDisp)
 
@@ -327,7 +327,7 @@ zaikoCheck2_End:
             ' wording, and the check goes on with whatever SAITEI_INSU typML holds. Any other
             ' non-OK result returns -255.
             kRet = InventoryCalculator.GetSaiteiSaidaiZaiko(typML, PO_ErrMsg)
-            If kRet <> cFUNCTION_RET_OK Then
+            If kRet <> Com01Def.C_OK Then
                 If kRet = 15 Then
                     saiteiZaiZero = True
                 Else
@@ -378,8 +378,8 @@ zaikoCheck2_End:
                     (m_JyuNew.HikiateZaiko.Item(i).SUNPOU_2 = typCalcInfo.SUNPOU_2) AndAlso _
                     (m_JyuNew.HikiateZaiko.Item(i).SUNPOU_3 = typCalcInfo.SUNPOU_3) AndAlso _
                     (m_JyuNew.HikiateZaiko.Item(i).SUNPOU_4 = typCalcInfo.SUNPOU_4) AndAlso _
-                    (m_JyuNew.HikiateZaiko.Item(i).KousinSiji = OrderClass.ChangeInstructionKind.Add) AndAlso _
-                    (m_JyuNew.HikiateZaiko.Item(i).SYUKKA_FL <> Definitions.genmSyukkaFl.All) Then
+                    (m_JyuNew.HikiateZaiko.Item(i).KousinSiji = CLS_D06_Jyu.enmKouSiji.Add) AndAlso _
+                    (m_JyuNew.HikiateZaiko.Item(i).SYUKKA_FL <> FKDef.genmSyukkaFl.All) Then
 
                     typZaiko.YUKO_INSU += m_JyuNew.HikiateZaiko.Item(i).SUR
                     typZaiko.YUKO_JUR += m_JyuNew.HikiateZaiko.Item(i).JUR

@@ -4,7 +4,7 @@ Option Explicit On
 Imports System.ComponentModel
 
 Partial Public Class OrderInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "定数"
     '------------------------
@@ -52,11 +52,11 @@ Partial Public Class OrderInputForm
         Dim i As Integer
         Dim SerchCnt As Integer
         Dim chkFl As Boolean
-        Dim TmpBd As OrderClass.OrderDetail = Nothing
+        Dim TmpBd As CLS_D06_Jyu.gtypJyuBd = Nothing
         '初期化
         Dim strCode As String = ""
         ' Line number of the first tax line; later tax lines count up from it.
-        Dim nextLineNo As Integer = SystemFlags.gunyTAX_LAST_LINE_NO
+        Dim nextLineNo As Integer = FK01.gunyTAX_LAST_LINE_NO
         Dim ZaikoHikiateInfo As MDL_Main.typZaikoHikiateInfo_Meisai = Nothing
 
         Try
@@ -79,7 +79,7 @@ Partial Public Class OrderInputForm
             CalcDenpyoZei(True)
             ' In these slip-level tax modes, each rate's HasuuZei from g_TotalByZeirit is put on
             ' one detail line before the tax lines are built below.
-            If m_Target.TAX_PROC_FL = Definitions.genmTaxProcFl.DenSoto Or m_Target.TAX_PROC_FL = Definitions.genmTaxProcFl.DenUti Or m_Target.TAX_PROC_FL = Definitions.genmTaxProcFl.DenMeisaiSoto Then
+            If m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.DenSoto Or m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.DenUti Or m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.DenMeisaiSoto Then
 
                 If MDL_Main.g_TotalByZeirit.Count > 0 Then
                     For i = 0 To MDL_Main.g_TotalByZeirit.Count - 1
@@ -88,7 +88,7 @@ Partial Public Class OrderInputForm
                                 '取得した消費税のコードと、入力されている消費税のコードが一致した場合、金額格納
                                 TmpBd = m_JyuNew.Bd(SerchCnt)
                                 If MDL_Main.g_TotalByZeirit(i).KAZEI_CD = TmpBd.KAZEI_CD AndAlso MDL_Main.g_TotalByZeirit(i).ZEIRIT = TmpBd.ZEIRIT Then
-                                    If m_Target.TAX_PROC_FL = Definitions.genmTaxProcFl.DenUti Then
+                                    If m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.DenUti Then
                                         '一括の場合は、ZEIOFFを更新用端数調整し、ZEIOFFに定額消費税を加算する
                                         TmpBd.ZEIOFF -= MDL_Main.g_TotalByZeirit(i).HasuuZei
                                         TmpBd.ZEI += MDL_Main.g_TotalByZeirit(i).HasuuZei
@@ -135,7 +135,7 @@ Partial Public Class OrderInputForm
                     ZaikoHikiateInfo.LINE_NO = TmpBd.LINE_NO
                     ZaikoHikiateInfo.SYUKKA_FL = TmpBd.SYUKKA_FL
                     ZaikoHikiateInfo.MEI_SEQ = TmpBd.JMEI_SEQ
-                    If SystemFlags.gkinoJYU_USE_NOUKIMEISAI = True Then
+                    If FK01.gkinoJYU_USE_NOUKIMEISAI = True Then
                         '納期明細ありの場合
                         ZaikoHikiateInfo.NOUKI_YMD = TmpBd.NOUKI_YMD
                     Else
@@ -144,9 +144,9 @@ Partial Public Class OrderInputForm
                     ' This step also runs for deleted rows, so the linked allocation of a deleted
                     ' row is marked Del.
                     If m_JyuNew.Bd(SerchCnt).DelChk Then
-                        ZaikoHikiateInfo.KousinSiji = OrderClass.ChangeInstructionKind.Del
+                        ZaikoHikiateInfo.KousinSiji = CLS_D06_Jyu.enmKouSiji.Del
                     Else
-                        ZaikoHikiateInfo.KousinSiji = OrderClass.ChangeInstructionKind.Add
+                        ZaikoHikiateInfo.KousinSiji = CLS_D06_Jyu.enmKouSiji.Add
                     End If
                     m_ZaikoHikiateInfo_Denpyo.Item(TmpBd.YUKO_ZAIKO_LISTINDEX) = ZaikoHikiateInfo
                 End If
@@ -234,13 +234,13 @@ Partial Public Class OrderInputForm
             '現金売上か否かで伝票区分を設定
             Select Case m_Target.GENKAKE_FL
                 ' Cash slips give the tax lines DENKU_CD "971", all others "961".
-                Case Definitions.genmGenKakeFl.Cash
+                Case FKDef.genmGenKakeFl.Cash
                     strCode = "971"
                 Case Else
                     strCode = "961"
             End Select
 
-            If m_Target.TAX_PROC_FL = Definitions.genmTaxProcFl.DenSoto Or m_Target.TAX_PROC_FL = Definitions.genmTaxProcFl.DenMeisaiSoto Then
+            If m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.DenSoto Or m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.DenMeisaiSoto Then
                 '伝票外税か、伝票明細行合計(外税)の場合、消費税明細を作成する
                 If MDL_Main.g_TotalByZeirit.Count > 0 Then
 
@@ -262,7 +262,7 @@ Partial Public Class OrderInputForm
                                 End If
                             Next
                             '課税コードからインデックスを取得
-                            SlipMaster.FK07_GetKazeiIdx(m_KazeiUri, TmpTotalByZeirit(i).KAZEI_CD)
+                            FK07.FK07_GetKazeiIdx(m_KazeiUri, TmpTotalByZeirit(i).KAZEI_CD)
                             '新規モードではなく、対象の消費税レコードが存在する
                             If m_Mode <> MyMode.Add2 AndAlso chkBdFl <> False Then
                                 ' The increment follows the sorted index i, so the tax line at
@@ -272,17 +272,17 @@ Partial Public Class OrderInputForm
                                 If i <> 0 Then nextLineNo += 1
                                 TmpBd.LINE_NO = nextLineNo
                                 TmpBd.DENKU_CD = strCode
-                                TmpBd.HIN_CD = SystemFlags.gunyZEI_CD
+                                TmpBd.HIN_CD = FK01.gunyZEI_CD
                                 TmpBd.HIN_NM1 = C_URI_DENPYOUZEI_HINMEI
                                 TmpBd.HIN_SYU_CD = _taxItemCategoryCode
                                 TmpBd.KAZEI_CD = TmpTotalByZeirit(i).KAZEI_CD
                                 TmpBd.ZEIRIT = CInt(TmpTotalByZeirit(i).ZEIRIT)
                                 TmpBd.IKKATUZEI = TmpTotalByZeirit(i).IKKATUZEI
-                                TmpBd.INPMAN = SystemFlags.gstrInpMan
+                                TmpBd.INPMAN = FK01.gstrInpMan
                                 If m_Mode = MyMode.Delete_2 Then
-                                    TmpBd.KousinSiji = OrderClass.ChangeInstructionKind.Del
+                                    TmpBd.KousinSiji = CLS_D06_Jyu.enmKouSiji.Del
                                 Else
-                                    TmpBd.KousinSiji = OrderClass.ChangeInstructionKind.Upd
+                                    TmpBd.KousinSiji = CLS_D06_Jyu.enmKouSiji.Upd
                                 End If
                             Else
                                 ' TmpBd still holds a line from an earlier loop, so it is cleared
@@ -293,19 +293,19 @@ Partial Public Class OrderInputForm
                                 TmpBd.JMEI_SEQ = MeiSeq
                                 TmpBd.LINE_NO = nextLineNo
                                 TmpBd.DENKU_CD = strCode
-                                TmpBd.HIN_CD = SystemFlags.gunyZEI_CD
+                                TmpBd.HIN_CD = FK01.gunyZEI_CD
                                 TmpBd.HIN_NM1 = C_URI_DENPYOUZEI_HINMEI
                                 TmpBd.HIN_SYU_CD = _taxItemCategoryCode
                                 TmpBd.KAZEI_CD = TmpTotalByZeirit(i).KAZEI_CD
                                 TmpBd.ZEIRIT = CInt(TmpTotalByZeirit(i).ZEIRIT)
                                 TmpBd.IKKATUZEI = TmpTotalByZeirit(i).IKKATUZEI
-                                TmpBd.INPMAN = SystemFlags.gstrInpMan
+                                TmpBd.INPMAN = FK01.gstrInpMan
                                 If m_Mode = MyMode.Delete_2 Then
                                     ' In Delete_2 a tax line that was never stored is marked Skip,
                                     ' while a stored one is marked Del above.
-                                    TmpBd.KousinSiji = OrderClass.ChangeInstructionKind.Skip
+                                    TmpBd.KousinSiji = CLS_D06_Jyu.enmKouSiji.Skip
                                 Else
-                                    TmpBd.KousinSiji = OrderClass.ChangeInstructionKind.Add
+                                    TmpBd.KousinSiji = CLS_D06_Jyu.enmKouSiji.Add
                                 End If
                             End If
                             m_JyuNew.Bd.Add(TmpBd)
@@ -317,7 +317,7 @@ Partial Public Class OrderInputForm
                 ' used, are appended with Del so the stored row is removed.
                 For i = 0 To m_TaxLineOldData.Count - 1
                     Dim chkBdFl As Boolean = True
-                    Dim dNextBd As OrderClass.OrderDetail = m_TaxLineOldData.Item(i)
+                    Dim dNextBd As CLS_D06_Jyu.gtypJyuBd = m_TaxLineOldData.Item(i)
                     For SerchCnt = 0 To m_JyuNew.Bd.Count - 1
                         '同じ明細連番の明細が存在するか確認
                         If dNextBd.JMEI_SEQ = m_JyuNew.Bd(SerchCnt).JMEI_SEQ Then
@@ -326,15 +326,15 @@ Partial Public Class OrderInputForm
                         End If
                     Next
                     If chkBdFl Then
-                        dNextBd.KousinSiji = OrderClass.ChangeInstructionKind.Del
+                        dNextBd.KousinSiji = CLS_D06_Jyu.enmKouSiji.Del
                         m_JyuNew.Bd.Add(dNextBd)
                     End If
                 Next
             ElseIf m_Mode <> MyMode.Add2 AndAlso m_TaxLineOldData.Count > 0 Then
                 '更新前に消費税明細情報が存在
                 For i = 0 To m_TaxLineOldData.Count - 1
-                    Dim dNextBd As OrderClass.OrderDetail = m_TaxLineOldData.Item(i)
-                    dNextBd.KousinSiji = OrderClass.ChangeInstructionKind.Del
+                    Dim dNextBd As CLS_D06_Jyu.gtypJyuBd = m_TaxLineOldData.Item(i)
+                    dNextBd.KousinSiji = CLS_D06_Jyu.enmKouSiji.Del
                     m_JyuNew.Bd.Add(dNextBd)
                 Next
             End If
@@ -359,13 +359,13 @@ Partial Public Class OrderInputForm
         ' each line without one. Each record is then matched against m_JyuOld.HikiateZaiko to
         ' settle Add, Upd or Del. SubDeleteMode ends with every record marked Del.
         Dim RtnCode As Integer = -255
-        Dim YukoZaikoInfo As OrderClass.AvailableStockRecord = Nothing
+        Dim YukoZaikoInfo As CLS_D06_Jyu.gtypYukoZaiko = Nothing
 
-        Dim JyuBd As OrderClass.OrderDetail = Nothing
-        Dim List_NewZaikoData As New List(Of OrderClass.AvailableStockRecord)
+        Dim JyuBd As CLS_D06_Jyu.gtypJyuBd = Nothing
+        Dim List_NewZaikoData As New List(Of CLS_D06_Jyu.gtypYukoZaiko)
 
-        Dim TmpYukoZaiko As OrderClass.AvailableStockRecord = Nothing
-        Dim List_OldZaikoData As New List(Of OrderClass.AvailableStockRecord)
+        Dim TmpYukoZaiko As CLS_D06_Jyu.gtypYukoZaiko = Nothing
+        Dim List_OldZaikoData As New List(Of CLS_D06_Jyu.gtypYukoZaiko)
 
         Try
             PO_ErrMsg = ""
@@ -386,7 +386,7 @@ Partial Public Class OrderInputForm
                         YukoZaikoInfo.MEI_SEQ = _W.MEI_SEQ
                         YukoZaikoInfo.JYU_NOUKI_YMD = _W.NOUKI_YMD
                         If SubDeleteMode = True Then
-                            YukoZaikoInfo.KousinSiji = OrderClass.ChangeInstructionKind.Del
+                            YukoZaikoInfo.KousinSiji = CLS_D06_Jyu.enmKouSiji.Del
                         Else
                             YukoZaikoInfo.KousinSiji = _W.KousinSiji
                         End If
@@ -406,9 +406,9 @@ Partial Public Class OrderInputForm
                         YukoZaikoInfo.DEN_BNR_CD = "4"
                         YukoZaikoInfo.DATA_NO = m_Target.JDATA_NO
                         ' Any other GENKAKE_FL leaves DENKU_CD as Initialize left it.
-                        If m_Target.GENKAKE_FL = Definitions.genmGenKakeFl.Kake Then
+                        If m_Target.GENKAKE_FL = FKDef.genmGenKakeFl.Kake Then
                             YukoZaikoInfo.DENKU_CD = "410"
-                        ElseIf m_Target.GENKAKE_FL = Definitions.genmGenKakeFl.Cash Then
+                        ElseIf m_Target.GENKAKE_FL = FKDef.genmGenKakeFl.Cash Then
                             YukoZaikoInfo.DENKU_CD = "420"
                         End If
 
@@ -444,7 +444,7 @@ Partial Public Class OrderInputForm
                     YukoZaikoInfo.LINE_NO = JyuBd.LINE_NO
                     YukoZaikoInfo.SYUKKA_FL = JyuBd.SYUKKA_FL
                     YukoZaikoInfo.MEI_SEQ = JyuBd.JMEI_SEQ
-                    If SystemFlags.gkinoJYU_USE_NOUKIMEISAI = True Then
+                    If FK01.gkinoJYU_USE_NOUKIMEISAI = True Then
                         '納期明細ありの場合
                         YukoZaikoInfo.JYU_NOUKI_YMD = JyuBd.NOUKI_YMD
                     Else
@@ -456,9 +456,9 @@ Partial Public Class OrderInputForm
                         JyuBd.DelChk = True Then
                         '伝票区分が掛売り上げ及び現金売り上げでない、もしくは倉庫がブランク、もしくは削除モードがTrue
                         'Skipだと検索で引っかかるからDeleteにしないとダメ。
-                        YukoZaikoInfo.KousinSiji = OrderClass.ChangeInstructionKind.Del
+                        YukoZaikoInfo.KousinSiji = CLS_D06_Jyu.enmKouSiji.Del
                     Else
-                        YukoZaikoInfo.KousinSiji = OrderClass.ChangeInstructionKind.Add
+                        YukoZaikoInfo.KousinSiji = CLS_D06_Jyu.enmKouSiji.Add
                     End If
 
                     YukoZaikoInfo.SOUKO_CD = JyuBd.SOUKO_CD
@@ -477,7 +477,7 @@ Partial Public Class OrderInputForm
                     YukoZaikoInfo.DATA_NO = m_Target.JDATA_NO
                     YukoZaikoInfo.DENKU_CD = JyuBd.DENKU_CD
                     ' A line with SYUKKA_FL All gets YUKO_FL 0, all others 1.
-                    If JyuBd.SYUKKA_FL = Definitions.genmSyukkaFl.All Then
+                    If JyuBd.SYUKKA_FL = FKDef.genmSyukkaFl.All Then
                         '有効フラグを立てない
                         YukoZaikoInfo.YUKO_FL = 0
                     Else
@@ -486,7 +486,7 @@ Partial Public Class OrderInputForm
                     YukoZaikoInfo.CNTER = 1
                     ' Tax lines are numbered from gunyTAX_LAST_LINE_NO up, so this keeps them out
                     ' of the stock allocation.
-                    If JyuBd.LINE_NO < SystemFlags.gunyTAX_LAST_LINE_NO Then
+                    If JyuBd.LINE_NO < FK01.gunyTAX_LAST_LINE_NO Then
                         List_NewZaikoData.Add(YukoZaikoInfo)
                     End If
                 End If
@@ -520,11 +520,11 @@ Partial Public Class OrderInputForm
                     AndAlso YukoZaikoInfo.SUNPOU_3 = TmpYukoZaiko.SUNPOU_3 _
                     AndAlso YukoZaikoInfo.SUNPOU_4 = TmpYukoZaiko.SUNPOU_4 Then
                         '同一のデータが存在している場合、KousinSijiの書き換えのみを実施
-                        If YukoZaikoInfo.KousinSiji = OrderClass.ChangeInstructionKind.Skip _
-                            Or YukoZaikoInfo.KousinSiji = OrderClass.ChangeInstructionKind.Del Then
-                            YukoZaikoInfo.KousinSiji = OrderClass.ChangeInstructionKind.Del
+                        If YukoZaikoInfo.KousinSiji = CLS_D06_Jyu.enmKouSiji.Skip _
+                            Or YukoZaikoInfo.KousinSiji = CLS_D06_Jyu.enmKouSiji.Del Then
+                            YukoZaikoInfo.KousinSiji = CLS_D06_Jyu.enmKouSiji.Del
                         Else
-                            YukoZaikoInfo.KousinSiji = OrderClass.ChangeInstructionKind.Upd
+                            YukoZaikoInfo.KousinSiji = CLS_D06_Jyu.enmKouSiji.Upd
                         End If
                         ' Removing the match lets each old record pair with at most one new
                         ' record. Exit For follows at once, so the shifted indexes are never read.
@@ -537,7 +537,7 @@ Partial Public Class OrderInputForm
             ' Old records left unmatched are no longer on the slip and are sent with Del.
             For i = 0 To List_OldZaikoData.Count - 1
                 YukoZaikoInfo = List_OldZaikoData(i)
-                YukoZaikoInfo.KousinSiji = OrderClass.ChangeInstructionKind.Del
+                YukoZaikoInfo.KousinSiji = CLS_D06_Jyu.enmKouSiji.Del
                 m_JyuNew.HikiateZaiko.Add(YukoZaikoInfo)
             Next
             RtnCode = 0
@@ -603,7 +603,7 @@ Partial Public Class OrderInputForm
         End Select
 
         ' The ledger step runs only with the option on and Result equal to 0.
-        If SystemFlags.gunyWEB_REPORT_OPTION = Definitions.genmWebReportOption.Ari Then
+        If FK01.gunyWEB_REPORT_OPTION = FKDef.genmWebReportOption.Ari Then
             If m_BgKousin.Result = 0 Then
                 Dim intResult As Integer = 0
                 Dim r_Tbl As New MDL_FK30_WebReport.gtypWRUploadData
@@ -619,7 +619,7 @@ Partial Public Class OrderInputForm
                 r_Tbl.FilePath = Me.lblFilePath.Text.Trim
                 r_Tbl.PgId = MDL_FK30_WebReport.m_PgTableInfo.PG_ID
                 r_Tbl.PgNm = MDL_FK30_WebReport.m_PgTableInfo.PG_NM
-                r_Tbl.Inpman = SystemFlags.gstrInpMan
+                r_Tbl.Inpman = FK01.gstrInpMan
 
                 Select Case m_BgKousin.TaskType
                     Case bgKousinType.DataInsert
@@ -628,7 +628,7 @@ Partial Public Class OrderInputForm
                             With m_JyuNew
                                 For i As Integer = 0 To .Bd.Count - 1
                                     '削除チェック済みレコード除く
-                                    If .Bd(i).KousinSiji <> OrderClass.ChangeInstructionKind.Del AndAlso .Bd(i).DelChk = False Then
+                                    If .Bd(i).KousinSiji <> CLS_D06_Jyu.enmKouSiji.Del AndAlso .Bd(i).DelChk = False Then
                                         ' GokeiKin sums ZEIOFF + IKKATUZEI of lines not marked Del
                                         ' or DelChk; e.g. lines of 1000 + 0 and 500 + 0 give 1500.
                                         r_Tbl.GokeiKin += .Bd(i).ZEIOFF + .Bd(i).IKKATUZEI
@@ -648,7 +648,7 @@ Partial Public Class OrderInputForm
                             With m_JyuNew
                                 For i As Integer = 0 To .Bd.Count - 1
                                     '削除チェック済みレコード除く
-                                    If .Bd(i).KousinSiji <> OrderClass.ChangeInstructionKind.Del AndAlso .Bd(i).DelChk = False Then
+                                    If .Bd(i).KousinSiji <> CLS_D06_Jyu.enmKouSiji.Del AndAlso .Bd(i).DelChk = False Then
                                         r_Tbl.GokeiKin += .Bd(i).ZEIOFF + .Bd(i).IKKATUZEI
                                     End If
                                 Next

@@ -2,7 +2,7 @@ Option Explicit On
 Imports GrapeCity.Win.Editors
 
 Partial Public Class OrderInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "定数定義"
     Private Const C_HTUINP_PGID As String = "D21"
@@ -122,7 +122,7 @@ Partial Public Class OrderInputForm
             End With
 
             'トップ画面に遷移
-            SystemFlags.FK01_FncToTopGamenEx(Me.Handle, "")
+            FK01.FK01_FncToTopGamenEx(Me.Handle, "")
 
             Me.Show()
 
@@ -134,10 +134,10 @@ Partial Public Class OrderInputForm
             End If
 
             ' 実行パスの作成(デフォルトのままカレントディレクトリが実行するプログラムのディレクトリになった)
-            Call IniFileHelper.Com05_PathBuild(SystemFlags.gstrExeDirNm, C_SYUKKOLST_EXENAME, m_BgKick.ExeFullPath)
+            Call Com05.Com05_PathBuild(FK01.gstrExeDirNm, C_SYUKKOLST_EXENAME, m_BgKick.ExeFullPath)
 
             '起動パラメータの作成
-            m_BgKick.ExeCmdLine = SystemFlags.gstrKaiCd & Space(1) & SystemFlags.gstrInpMan & Space(1) & SystemFlags.gstrTanmatu & Space(1) & SystemFlags.gstrTanmatuName & Space(1) & CStr(Me.Handle) & " 受注即伝 " & CStr(m_JyuNew.JDATA_NO)
+            m_BgKick.ExeCmdLine = FK01.gstrKaiCd & Space(1) & FK01.gstrInpMan & Space(1) & FK01.gstrTanmatu & Space(1) & FK01.gstrTanmatuName & Space(1) & CStr(Me.Handle) & " 受注即伝 " & CStr(m_JyuNew.JDATA_NO)
 
             '既に起動されているかのチェック
             If (CheckHyojiPG(C_SYUKKOLST_PGID, "出庫伝票", "出庫伝票の即時発行", PO_ErrMsg) <> 0) Then
@@ -145,7 +145,7 @@ Partial Public Class OrderInputForm
             End If
 
             'PGIDの登録
-            wkRet = SystemFlags.FK01_FncEntry_PGID(m_BgKick.TagerPdId, wkPg, wkMsg, PO_ErrMsg, False)
+            wkRet = FK01.FK01_FncEntry_PGID(m_BgKick.TagerPdId, wkPg, wkMsg, PO_ErrMsg, False)
 
             ' A positive code means the program is already registered on this or another terminal,
             ' and wkMsg holds its name. A negative code keeps the text set by FK01_FncEntry_PGID.
@@ -164,7 +164,7 @@ Partial Public Class OrderInputForm
             m_BgKick.IsEntryOk = True
 
             '操作ログ出力
-            SystemFlags.FK01_WriteOpeLog("発行", "出庫伝票" & ", 受注No: " & OrderNoEditor.Text)
+            FK01.FK01_WriteOpeLog("発行", "出庫伝票" & ", 受注No: " & OrderNoEditor.Text)
             bgwKick.RunWorkerAsync()
             wkResult = True
 
@@ -201,10 +201,10 @@ Partial Public Class OrderInputForm
                 End With
 
                 ' 実行パスの作成(デフォルトのままカレントディレクトリが実行するプログラムのディレクトリになった)
-                Call IniFileHelper.Com05_PathBuild(SystemFlags.gstrExeDirNm, C_HTUINP_EXENAME, m_BgKick.ExeFullPath)
+                Call Com05.Com05_PathBuild(FK01.gstrExeDirNm, C_HTUINP_EXENAME, m_BgKick.ExeFullPath)
 
                 '起動パラメータの作成
-                m_BgKick.ExeCmdLine = SystemFlags.gstrKaiCd & Space(1) & SystemFlags.gstrInpMan & Space(1) & SystemFlags.gstrTanmatu & Space(1) & SystemFlags.gstrTanmatuName & Space(1) & CStr(Me.Handle) & " 受注同時発注 " & CStr(m_JyuNew.JDATA_NO)
+                m_BgKick.ExeCmdLine = FK01.gstrKaiCd & Space(1) & FK01.gstrInpMan & Space(1) & FK01.gstrTanmatu & Space(1) & FK01.gstrTanmatuName & Space(1) & CStr(Me.Handle) & " 受注同時発注 " & CStr(m_JyuNew.JDATA_NO)
             End If
 
             ' Entry 0 is never launched. Each call moves the index forward by one and starts at
@@ -214,7 +214,7 @@ Partial Public Class OrderInputForm
                 m_BgKick.DoujiHtuIdx += 1
 
                 'トップ画面に遷移
-                SystemFlags.FK01_FncToTopGamenEx(Me.Handle, "")
+                FK01.FK01_FncToTopGamenEx(Me.Handle, "")
 
                 Me.Show()
 
@@ -227,7 +227,7 @@ Partial Public Class OrderInputForm
                 End If
 
                 'PGIDの登録
-                wkRet = SystemFlags.FK01_FncEntry_PGID(m_BgKick.TagerPdId, wkPg, wkMsg, PO_ErrMsg, False)
+                wkRet = FK01.FK01_FncEntry_PGID(m_BgKick.TagerPdId, wkPg, wkMsg, PO_ErrMsg, False)
 
                 If (wkRet <> 0) Then
                     If (wkRet > 0) Then
@@ -279,10 +279,10 @@ Partial Public Class OrderInputForm
                 End With
 
                 ' 実行パスの作成(デフォルトのままカレントディレクトリが実行するプログラムのディレクトリになった)
-                Call IniFileHelper.Com05_PathBuild(SystemFlags.gstrExeDirNm, C_HTUINP_EXENAME, m_BgKick.ExeFullPath)
+                Call Com05.Com05_PathBuild(FK01.gstrExeDirNm, C_HTUINP_EXENAME, m_BgKick.ExeFullPath)
 
                 '起動パラメータの作成
-                m_BgKick.ExeCmdLine = SystemFlags.gstrKaiCd & Space(1) & SystemFlags.gstrInpMan & Space(1) & SystemFlags.gstrTanmatu & Space(1) & SystemFlags.gstrTanmatuName & Space(1) & CStr(Me.Handle) & " 受注同時発注修正"
+                m_BgKick.ExeCmdLine = FK01.gstrKaiCd & Space(1) & FK01.gstrInpMan & Space(1) & FK01.gstrTanmatu & Space(1) & FK01.gstrTanmatuName & Space(1) & CStr(Me.Handle) & " 受注同時発注修正"
 
             End If
 
@@ -290,7 +290,7 @@ Partial Public Class OrderInputForm
                 m_BgKick.DoujiEditHtuIdx += 1
 
                 'トップ画面に遷移
-                SystemFlags.FK01_FncToTopGamenEx(Me.Handle, "")
+                FK01.FK01_FncToTopGamenEx(Me.Handle, "")
 
                 Me.Show()
 
@@ -301,7 +301,7 @@ Partial Public Class OrderInputForm
                 End If
 
                 'PGIDの登録
-                wkRet = SystemFlags.FK01_FncEntry_PGID(m_BgKick.TagerPdId, wkPg, wkMsg, PO_ErrMsg, False)
+                wkRet = FK01.FK01_FncEntry_PGID(m_BgKick.TagerPdId, wkPg, wkMsg, PO_ErrMsg, False)
 
                 If (wkRet <> 0) Then
                     If (wkRet > 0) Then
@@ -349,10 +349,10 @@ Partial Public Class OrderInputForm
                 End With
 
                 ' 実行パスの作成(デフォルトのままカレントディレクトリが実行するプログラムのディレクトリになった)
-                Call IniFileHelper.Com05_PathBuild(SystemFlags.gstrExeDirNm, C_HTUINP_EXENAME, m_BgKick.ExeFullPath)
+                Call Com05.Com05_PathBuild(FK01.gstrExeDirNm, C_HTUINP_EXENAME, m_BgKick.ExeFullPath)
 
                 '起動パラメータの作成
-                m_BgKick.ExeCmdLine = SystemFlags.gstrKaiCd & Space(1) & SystemFlags.gstrInpMan & Space(1) & SystemFlags.gstrTanmatu & Space(1) & SystemFlags.gstrTanmatuName & Space(1) & CStr(Me.Handle) & " 受注同時発注削除"
+                m_BgKick.ExeCmdLine = FK01.gstrKaiCd & Space(1) & FK01.gstrInpMan & Space(1) & FK01.gstrTanmatu & Space(1) & FK01.gstrTanmatuName & Space(1) & CStr(Me.Handle) & " 受注同時発注削除"
 
             End If
 
@@ -360,7 +360,7 @@ Partial Public Class OrderInputForm
                 m_BgKick.DoujiDeleteHtuIdx += 1
 
                 'トップ画面に遷移
-                SystemFlags.FK01_FncToTopGamenEx(Me.Handle, "")
+                FK01.FK01_FncToTopGamenEx(Me.Handle, "")
 
                 Me.Show()
 
@@ -371,7 +371,7 @@ Partial Public Class OrderInputForm
                 End If
 
                 'PGIDの登録
-                wkRet = SystemFlags.FK01_FncEntry_PGID(m_BgKick.TagerPdId, wkPg, wkMsg, PO_ErrMsg, False)
+                wkRet = FK01.FK01_FncEntry_PGID(m_BgKick.TagerPdId, wkPg, wkMsg, PO_ErrMsg, False)
 
                 If (wkRet <> 0) Then
                     If (wkRet > 0) Then
@@ -423,7 +423,7 @@ Partial Public Class OrderInputForm
             ' FK01_FncToTopGamen or an exception returns -255.
             Do
                 'すでに起動されているかチェック
-                Select Case SystemFlags.FK01_FncCheckHyojiPG(PI_TargetPgId, nwid, PO_ErrMsg)
+                Select Case FK01.FK01_FncCheckHyojiPG(PI_TargetPgId, nwid, PO_ErrMsg)
 
                     Case 0
                         Exit Do
@@ -432,7 +432,7 @@ Partial Public Class OrderInputForm
                         '画面のモーダル処理でこの処理がコールされるため、
                         'この処理フローでは以下の警告メッセージを表示させることが出来ない
                         'モーダル処理を解除させるためにトップ画面に遷移させる
-                        If (SystemFlags.FK01_FncToTopGamen(nwid, PO_ErrMsg) < 0) Then
+                        If (FK01.FK01_FncToTopGamen(nwid, PO_ErrMsg) < 0) Then
                             Exit Try
                         End If
 
@@ -532,7 +532,7 @@ Partial Public Class OrderInputForm
                 m_BgKick.IsKickOk = False
                 m_BgKick.IsEntryOk = False
 
-                SystemFlags.FK01_FncClear_PGID(m_BgKick.TagerPdId, PL_ErrMsg)
+                FK01.FK01_FncClear_PGID(m_BgKick.TagerPdId, PL_ErrMsg)
 
                 ' A failed purchase-order launch ends the whole chain, and the clear message still
                 ' reaches m_BgKick.ErrMsg through Finally. For other task types the message is

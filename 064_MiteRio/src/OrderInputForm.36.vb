@@ -5,7 +5,7 @@ Imports FarPoint.Win.Spread
 Imports CustomClass
 
 Partial Public Class OrderInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' Runs after a background save to set the next mode and focus. The Finally block always runs,
@@ -503,7 +503,7 @@ Partial Public Class OrderInputForm
 
             ' This is saved under "FormFontSize", the key that ReadUnyo_Settei reads back.
             FK01_WriteUnyoInfo("D06",
-                               SystemFlags.gstrInpMan, "FormFontSize", Me.Font.Size, "",
+                               FK01.gstrInpMan, "FormFontSize", Me.Font.Size, "",
                                True, True, "", "", "", "")
 
         Catch ex As Exception
@@ -576,7 +576,7 @@ Partial Public Class OrderInputForm
 
         Dim strMsg As String = ""
 
-        Dim UnyoInfoList As New List(Of SystemFlags.gtypUnyoInfo)
+        Dim UnyoInfoList As New List(Of FK01.gtypUnyoInfo)
 
         Try
 
@@ -584,7 +584,7 @@ Partial Public Class OrderInputForm
 
                 ' A read error comes back in strMsg. The loop still runs on whatever list is
                 ' returned.
-                SystemFlags.FK01_GetUnyoInfo("D06", SystemFlags.gstrInpMan, "", UnyoInfoList, strMsg)
+                FK01.FK01_GetUnyoInfo("D06", FK01.gstrInpMan, "", UnyoInfoList, strMsg)
 
                 For n As Integer = 0 To UnyoInfoList.Count - 1
                     Select Case UnyoInfoList(n).UNYO_KEY

@@ -1,5 +1,5 @@
 Partial Public Class OrderInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "定数"
 
@@ -27,15 +27,15 @@ Partial Public Class OrderInputForm
 
         Dim pr_SYOSUTI_ As Decimal = 0
         Dim pr_RYOSUTI_ As Decimal = 0
-        Dim pr_JUR_KEI_FL As Definitions.genmJurKeiFl = 0
-        Dim pr_JUR_HSU_FL As Definitions.genmJurHsuFl = 0
+        Dim pr_JUR_KEI_FL As FKDef.genmJurKeiFl = 0
+        Dim pr_JUR_HSU_FL As FKDef.genmJurHsuFl = 0
 
         Dim pr_IdxZaikoHikiate As Integer = 0
         Dim pr_Frm As StockAllocationForm = Nothing
         Dim pr_RowIdx As Integer
         Dim pr_UseDanCnt As Integer
 
-        Dim pr_JYU_SYUKKA_FL As Definitions.genmSyukkaFl
+        Dim pr_JYU_SYUKKA_FL As FKDef.genmSyukkaFl
 
         Dim pr_TaisyoFl As Boolean
 
@@ -52,7 +52,7 @@ Partial Public Class OrderInputForm
 
         Dim pr_ListHikiate_Tmp As New MDL_Main.typZaikoHikiateInfo_Meisai
 
-        Dim pr_JYU_SYUKKA_FL_OLD As Definitions.genmSyukkaFl
+        Dim pr_JYU_SYUKKA_FL_OLD As FKDef.genmSyukkaFl
 
         Dim pr_ZaikoHikiateSTR As String
 
@@ -120,7 +120,7 @@ Partial Public Class OrderInputForm
 
                     pr_DenkuSyu = SpdComm.GetCellValue_String(spd1_Main, pr_RowIdx + .Fld(47).Dan, .Fld(47).Retu)
 
-                    SlipMaster.FK07_GetDenkuIdx(m_DenkuJyu, pr_DenkuSyu)
+                    FK07.FK07_GetDenkuIdx(m_DenkuJyu, pr_DenkuSyu)
 
                     pr_TaisyoFl = SpdComm.GetCellValue_Boolean(spd1_Main, pr_RowIdx + .Fld(0).Dan, .Fld(0).Retu)
 
@@ -204,21 +204,21 @@ Partial Public Class OrderInputForm
                             pr_OneRowZaikoCalcInfo_Tmp.YUKO_INSU = pr_ListHikiate_Tmp.OneMeisaiYukozaikoHikiateInfo.Item(i).SIYO_INSU * (-1)
 
                             '【A】出荷完全品と【B】出荷した受注の合計数でA+Bとなる。
-                            If pr_JYU_SYUKKA_FL_OLD = Definitions.genmSyukkaFl.All Then
-                                If pr_JYU_SYUKKA_FL = Definitions.genmSyukkaFl.Itibu Then
+                            If pr_JYU_SYUKKA_FL_OLD = FKDef.genmSyukkaFl.All Then
+                                If pr_JYU_SYUKKA_FL = FKDef.genmSyukkaFl.Itibu Then
                                     pr_OneRowZaikoCalcInfo_Tmp.YUKO_INSU = pr_OneRowZaikoCalcInfo_Tmp.YUKO_INSU + pr_IchimeisaiSyukkaSUR
                                 End If
-                                If pr_JYU_SYUKKA_FL = Definitions.genmSyukkaFl.All Then
+                                If pr_JYU_SYUKKA_FL = FKDef.genmSyukkaFl.All Then
                                     pr_OneRowZaikoCalcInfo_Tmp.YUKO_INSU = 0
                                 End If
                             End If
 
 
-                            If pr_JYU_SYUKKA_FL_OLD = Definitions.genmSyukkaFl.Itibu Then
-                                If pr_JYU_SYUKKA_FL = Definitions.genmSyukkaFl.Itibu Then
+                            If pr_JYU_SYUKKA_FL_OLD = FKDef.genmSyukkaFl.Itibu Then
+                                If pr_JYU_SYUKKA_FL = FKDef.genmSyukkaFl.Itibu Then
                                     pr_OneRowZaikoCalcInfo_Tmp.YUKO_INSU = 0
                                 End If
-                                If pr_JYU_SYUKKA_FL = Definitions.genmSyukkaFl.All Then
+                                If pr_JYU_SYUKKA_FL = FKDef.genmSyukkaFl.All Then
                                     pr_OneRowZaikoCalcInfo_Tmp.YUKO_INSU = pr_IchimeisaiSyukkaSUR * (-1)
                                 End If
                             End If
@@ -251,7 +251,7 @@ Partial Public Class OrderInputForm
                     ' Other rows count only when unchecked, of slip kind "410" or "420", not fully
                     ' shipped, and for the same item as the edited row.
                     If pr_TaisyoFl = False AndAlso (pr_DenkuSyu = "410" Or pr_DenkuSyu = "420") Then
-                        If pr_JYU_SYUKKA_FL <> Definitions.genmSyukkaFl.All Then
+                        If pr_JYU_SYUKKA_FL <> FKDef.genmSyukkaFl.All Then
                             If pr_ZaikoCalcInfo_Tmp.HIN_CD = pr_OneRowZaikoCalcInfo.HIN_CD Then
                                 pr_ListZaikoCalcInfo.Add(pr_ZaikoCalcInfo_Tmp)
                             End If
@@ -391,7 +391,7 @@ Partial Public Class OrderInputForm
                 '-----------------------------------------------------------------
                 '   WEB帳票OPTION ON の時
                 '-----------------------------------------------------------------
-                If SystemFlags.gunyWEB_REPORT_OPTION = Definitions.genmWebReportOption.Ari Then
+                If FK01.gunyWEB_REPORT_OPTION = FKDef.genmWebReportOption.Ari Then
                     Dim pr_RirekiPDFChk As String = ""
                     'ファイルの種類によりチェックの有無を変える
                     pr_RirekiPDFChk = System.IO.Path.GetExtension(CStr(lblFilePath.Tag).Trim).ToLower
@@ -431,7 +431,7 @@ Partial Public Class OrderInputForm
         '-----------------------------------------------------------------
         '   WEB帳票OPTION ON の時
         '-----------------------------------------------------------------
-        If SystemFlags.gunyWEB_REPORT_OPTION = Definitions.genmWebReportOption.Ari Then
+        If FK01.gunyWEB_REPORT_OPTION = FKDef.genmWebReportOption.Ari Then
             ' WEB帳票は種類によりクリアする時にチェックの有無を変える
             Dim pr_RirekiPDFChk As String = ""
             pr_RirekiPDFChk = System.IO.Path.GetExtension(CStr(lblFilePath.Tag).Trim).ToLower
@@ -485,7 +485,7 @@ CLEAR_END:
             '-----------------------------------------------------------------
             '   WEB帳票OPTION ON の時
             '-----------------------------------------------------------------
-            If SystemFlags.gunyWEB_REPORT_OPTION = Definitions.genmWebReportOption.Ari Then
+            If FK01.gunyWEB_REPORT_OPTION = FKDef.genmWebReportOption.Ari Then
                 'Azureへ接続
                 If MDL_FK30_WebReport.ConnectToWebReportDB(pr_ErrDetailMSG) <> Com01Def.C_OK Then
                     ' Exit Sub inside Try still runs the Finally block, so any error detail set by
@@ -523,12 +523,12 @@ CLEAR_END:
                 If pr_WRChoboDsLIst.Tables(0).Rows.Count <> 0 AndAlso CStr(pr_WRChoboDsLIst.Tables(0).Rows(0).Item("CHOBO_ID")).Trim <> "" Then
 
                     'デフォルト
-                    If (IniFileHelper.Com05_IniGet(SystemFlags.gstrMyPgIniFullPath, Me.Name, "DownloadDirNm", pr_WRChoboDefaultDir) = Com01Def.C_OK And pr_WRChoboDefaultDir <> "") Then
+                    If (Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "DownloadDirNm", pr_WRChoboDefaultDir) = Com01Def.C_OK And pr_WRChoboDefaultDir <> "") Then
                         ' The last used download folder is stored in the program INI under this
                         ' form's name. The temp folder is used when it is unset or empty.
                         pr_WRChoboDownDir = pr_WRChoboDefaultDir
                     Else
-                        pr_WRChoboDownDir = SystemFlags.gstrMyTmpDirNm
+                        pr_WRChoboDownDir = FK01.gstrMyTmpDirNm
                     End If
 
                     If MDL_FK30_WebReport.DownloadWRChobo("in", "", MDL_FK30_WebReport.m_PgTableInfo.PG_ID, _
@@ -539,7 +539,7 @@ CLEAR_END:
                         Exit Sub
                     End If
                     ' The folder is saved back only after a successful download.
-                    IniFileHelper.Com05_IniSet(SystemFlags.gstrMyPgIniFullPath, Me.Name, "DownloadDirNm", pr_WRChoboDownDir)
+                    Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "DownloadDirNm", pr_WRChoboDownDir)
 
                 Else
                     '-----------------------------------------------------------------

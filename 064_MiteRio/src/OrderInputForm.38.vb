@@ -3,7 +3,7 @@ Imports System.Math
 Imports System.Text
 
 Partial Public Class OrderInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "定数宣言 (Const)"
 
@@ -324,8 +324,8 @@ Partial Public Class OrderInputForm
 
         Public JDATA_NO As Integer                        '-------- 受注データ番号
         Public MDATA_NO As Integer                        '-------- 見積データ番号
-        Public GENKAKE_FL As Definitions.genmGenKakeFl    '-------- 現金掛区分F
-        Public TAX_PROC_FL As Definitions.genmTaxProcFl   '-------- 税計算区分F
+        Public GENKAKE_FL As FKDef.genmGenKakeFl    '-------- 現金掛区分F
+        Public TAX_PROC_FL As FKDef.genmTaxProcFl   '-------- 税計算区分F
         Public MEMO As String                             '-------- 見積摘要
 
         ''' <summary>
@@ -335,8 +335,8 @@ Partial Public Class OrderInputForm
         Public Sub Initialize()
             Me.JDATA_NO = 0
             Me.MDATA_NO = 0
-            Me.GENKAKE_FL = Definitions.genmGenKakeFl.Kake
-            Me.TAX_PROC_FL = Definitions.genmTaxProcFl.SeiqSoto
+            Me.GENKAKE_FL = FKDef.genmGenKakeFl.Kake
+            Me.TAX_PROC_FL = FKDef.genmTaxProcFl.SeiqSoto
             Me.MEMO = ""
         End Sub
 
@@ -553,7 +553,7 @@ Partial Public Class OrderInputForm
 
     Private Structure typSaiban
         Public DATA_NO As Integer
-        Public SAIBANHOU As Definitions.genmSaibanHou
+        Public SAIBANHOU As FKDef.genmSaibanHou
         Public DEN_NO As Integer
         Public MIN_NO As Integer
         Public MAX_NO As Integer
@@ -589,7 +589,7 @@ Partial Public Class OrderInputForm
 
         Dim strErrMsg As String = ""
         Dim intRet As Integer
-        Dim lstJyuHd As New List(Of OrderClass.OrderHeader)
+        Dim lstJyuHd As New List(Of CLS_D06_Jyu.gtypJyuHd)
         Dim sbSql As New StringBuilder
         Dim dsJyu As DataSet = Nothing
         Dim strJyuNo As String = ""
@@ -614,8 +614,8 @@ Partial Public Class OrderInputForm
                 ' Padded to nine so it compares as text against values of the same width: "123"
                 ' becomes six spaces plus "123", which sorts before "     1000". Unpadded, "123"
                 ' would sort after "1000".
-                sbSql.AppendLine("JYU_NO < '" & DateFormatter.Com06_ForSql(strJyuNo.Trim.PadLeft(9), False) & "' AND ")
-                sbSql.AppendLine("KAISYA_CD = '" & DateFormatter.Com06_ForSql(SystemFlags.gstrKaiCd, False) & "' ")
+                sbSql.AppendLine("JYU_NO < '" & Com06.Com06_ForSql(strJyuNo.Trim.PadLeft(9), False) & "' AND ")
+                sbSql.AppendLine("KAISYA_CD = '" & Com06.Com06_ForSql(FK01.gstrKaiCd, False) & "' ")
                 sbSql.AppendLine("ORDER BY ")
                 ' Only the first row is read, so the descending order is what makes it the nearest
                 ' lower number.
@@ -623,7 +623,7 @@ Partial Public Class OrderInputForm
                 dsJyu = New DataSet
                 ' Exit Sub inside Try still runs Finally, which is what shows strErrMsg for these
                 ' cases.
-                Select Case SystemFlags.gcnnMain.ExecuteAdapter(sbSql.ToString, dsJyu, "")
+                Select Case FK01.gcnnMain.ExecuteAdapter(sbSql.ToString, dsJyu, "")
                     Case Com01Def.Com01Err.Ok
                         strMoveJyuNo = CStr(dsJyu.Tables(0).Rows(0)("JYU_NO"))
                     Case Com01Def.Com01Err.Inv
@@ -641,13 +641,13 @@ Partial Public Class OrderInputForm
                 sbSql.AppendLine("FROM ")
                 sbSql.AppendLine("D06_JYU_HD ")
                 sbSql.AppendLine("WHERE ")
-                sbSql.AppendLine("JYU_NO > '" & DateFormatter.Com06_ForSql(strJyuNo.Trim.PadLeft(9), False) & "' AND ")
-                sbSql.AppendLine("KAISYA_CD = '" & DateFormatter.Com06_ForSql(SystemFlags.gstrKaiCd, False) & "' ")
+                sbSql.AppendLine("JYU_NO > '" & Com06.Com06_ForSql(strJyuNo.Trim.PadLeft(9), False) & "' AND ")
+                sbSql.AppendLine("KAISYA_CD = '" & Com06.Com06_ForSql(FK01.gstrKaiCd, False) & "' ")
                 sbSql.AppendLine("ORDER BY ")
                 ' Ascending order makes the first row the nearest higher number.
                 sbSql.AppendLine("JYU_NO ASC ")
                 dsJyu = New DataSet
-                Select Case SystemFlags.gcnnMain.ExecuteAdapter(sbSql.ToString, dsJyu, "")
+                Select Case FK01.gcnnMain.ExecuteAdapter(sbSql.ToString, dsJyu, "")
                     Case Com01Def.Com01Err.Ok
                         strMoveJyuNo = CStr(dsJyu.Tables(0).Rows(0)("JYU_NO"))
                     Case Com01Def.Com01Err.Inv

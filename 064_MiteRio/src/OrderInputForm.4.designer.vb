@@ -1,14 +1,14 @@
 Partial Class OrderInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     Friend WithEvents SpreadPanel As System.Windows.Forms.Panel
-    Friend WithEvents txtEditorStr_Cd As FKop.Ctl_GcColorText
-    Friend WithEvents cboEditor_Tani As FKop.Ctl_GcColorCombo
-    Friend WithEvents cboEditor_Hinsyu As FKop.Ctl_GcColorCombo
-    Friend WithEvents cboEditor_Denku As FKop.Ctl_GcColorCombo
-    Friend WithEvents txtEditorYmd As FKop.Ctl_GcColorDate
-    Friend WithEvents txtEditorNum As FKop.Ctl_GcColorNum
-    Friend WithEvents txtEditorStr_Nm As FKop.Ctl_GcColorText
+    Friend WithEvents txtEditorStr_Cd As MiteRio.Ctl_GcColorText
+    Friend WithEvents cboEditor_Tani As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents cboEditor_Hinsyu As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents cboEditor_Denku As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents txtEditorYmd As MiteRio.Ctl_GcColorDate
+    Friend WithEvents txtEditorNum As MiteRio.Ctl_GcColorNum
+    Friend WithEvents txtEditorStr_Nm As MiteRio.Ctl_GcColorText
     Friend WithEvents DetailSpread As FarPoint.Win.Spread.FpSpread
     Friend WithEvents spd1_Main As FarPoint.Win.Spread.SheetView
     Friend WithEvents bgwKick As System.ComponentModel.BackgroundWorker
@@ -23,13 +23,13 @@ Partial Class OrderInputForm
     Friend WithEvents DropDownButton10 As GrapeCity.Win.Editors.DropDownButton
     Friend WithEvents GcShortcut1 As GrapeCity.Win.Editors.GcShortcut
     Friend WithEvents pnlGenkakeFl As System.Windows.Forms.Panel
-    Friend WithEvents radGenkakeFl_Cash As FKop.Ctl_ColorRadio
-    Friend WithEvents radGenkakeFl_Kake As FKop.Ctl_ColorRadio
+    Friend WithEvents radGenkakeFl_Cash As MiteRio.Ctl_ColorRadio
+    Friend WithEvents radGenkakeFl_Kake As MiteRio.Ctl_ColorRadio
     Friend WithEvents lblGenkakeFl_Title As System.Windows.Forms.Label
-    Friend WithEvents cboEditor_Kazei As FKop.Ctl_GcColorCombo
-    Friend WithEvents txtTokskNm2 As FKop.Ctl_GcColorText
-    Friend WithEvents txtTokskNm1 As FKop.Ctl_GcColorText
+    Friend WithEvents cboEditor_Kazei As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents txtTokskNm2 As MiteRio.Ctl_GcColorText
+    Friend WithEvents txtTokskNm1 As MiteRio.Ctl_GcColorText
     Friend WithEvents mnuRowCopy As ToolStripMenuItem
-    Friend WithEvents OrderNoEditor As FKop.Ctl_GcColorText
+    Friend WithEvents OrderNoEditor As MiteRio.Ctl_GcColorText
     Friend WithEvents DropDownButton2 As GrapeCity.Win.Editors.DropDownButton
 End Class

@@ -6,7 +6,7 @@ Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
 
 Partial Public Class OrderInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 
 #Region " 単項目入力制御関連 "
@@ -32,24 +32,24 @@ Partial Public Class OrderInputForm
                             ' Initialize first so only the criterion chosen by the system flag
                             ' reaches the search, and the other stays at its initialized value.
                             wTypKnskSingleJoken.Initialize()
-                            If SystemFlags.gunyKNSK_INIT_URI_HIN = Definitions.genmKnskInitUriHin.TanJigyou Then
+                            If FK01.gunyKNSK_INIT_URI_HIN = FKDef.genmKnskInitUriHin.TanJigyou Then
                                 wTypKnskSingleJoken.JigyouCd = m_Tanto.JIGYOU_CD
-                            ElseIf SystemFlags.gunyKNSK_INIT_URI_HIN = Definitions.genmKnskInitUriHin.Toksk Then
+                            ElseIf FK01.gunyKNSK_INIT_URI_HIN = FKDef.genmKnskInitUriHin.Toksk Then
                                 wTypKnskSingleJoken.TokskCd = Me.txtTokskCd.Text
                             End If
 
                             '結果画面から戻った時に検索条件を復元
-                            ItemSearch.gusrFK02_HinCdTop = wZenbuHin
+                            FK02.gusrFK02_HinCdTop = wZenbuHin
 
                             ' A non-zero result leaves the editor and m_MeisaiInput_Hin unchanged.
                             ' Handled is already True, so the key is consumed either way.
-                            If ItemSearch.FK02_Search_Hin(Me.txtEditorStr_Cd.Text, True, ItemSearch.UsageFlag.SiyoOn,
+                            If FK02.FK02_Search_Hin(Me.txtEditorStr_Cd.Text, True, FK02.FK02Siyokbn.SiyoOn,
                                           wTypKnskSingleJoken.TokskCd, "",
                                           wTypKnskSingleJoken.JigyouCd, 0, 0, 0, 0, 0, 0, 0) <> 0 Then
                                 Exit Sub
                             End If
-                            m_MeisaiInput_Hin = ItemSearch.gusrFK02_Hin
-                            Me.txtEditorStr_Cd.Text = ItemSearch.gusrFK02_Hin.HIN_CD
+                            m_MeisaiInput_Hin = FK02.gusrFK02_Hin
+                            Me.txtEditorStr_Cd.Text = FK02.gusrFK02_Hin.HIN_CD
                             Me.txtEditorStr_Cd.Modified = True      'EditorUpdateFromCell()で次の行に移るために必要
                             Me.CellUpdateFromEditor(Nothing)
                             ' Modified is cleared again so the Enter branch, which only looks up
@@ -63,8 +63,8 @@ Partial Public Class OrderInputForm
                             ' FncItiranKeyDown.
                             If Me.txtEditorStr_Cd.ReadOnly = False Then
                                 e.Handled = True
-                                If ItemSearch.FK02_Search_Sirsk(Me.txtEditorStr_Cd.Text, True, ItemSearch.UsageFlag.SiyoOn, m_sKnskInitJigyouCd) <> 0 Then Exit Sub
-                                m_MeisaiInput_Sirsk = ItemSearch.gusrFK02_Sirsk
+                                If FK02.FK02_Search_Sirsk(Me.txtEditorStr_Cd.Text, True, FK02.FK02Siyokbn.SiyoOn, m_sKnskInitJigyouCd) <> 0 Then Exit Sub
+                                m_MeisaiInput_Sirsk = FK02.gusrFK02_Sirsk
                                 Me.txtEditorStr_Cd.Text = m_MeisaiInput_Sirsk.SIRSK_CD
                                 Me.txtEditorStr_Cd.Modified = True      'EditorUpdateFromCell()で次の行に移るために必要
                                 Me.CellUpdateFromEditor(Nothing)
@@ -85,10 +85,10 @@ Partial Public Class OrderInputForm
 
                                 ' The exact lookup passes no customer or business code, so the
                                 ' system flag narrows only the search list, not a typed code.
-                                If ItemSearch.FK02_Search_Hin(Me.txtEditorStr_Cd.Text, False, ItemSearch.UsageFlag.SiyoOn,
+                                If FK02.FK02_Search_Hin(Me.txtEditorStr_Cd.Text, False, FK02.FK02Siyokbn.SiyoOn,
                                                             "", "", "", 0, 0, 0, 0, 0, 0, 0) = 0 Then
-                                    m_MeisaiInput_Hin = ItemSearch.gusrFK02_Hin
-                                    Me.txtEditorStr_Cd.Text = ItemSearch.gusrFK02_Hin.HIN_CD
+                                    m_MeisaiInput_Hin = FK02.gusrFK02_Hin
+                                    Me.txtEditorStr_Cd.Text = FK02.gusrFK02_Hin.HIN_CD
                                     Me.txtEditorStr_Cd.Modified = True      'EditorUpdateFromCell()で次の行に移るために必要
                                     Me.CellUpdateFromEditor(Nothing)
                                     Me.txtEditorStr_Cd.Modified = False
@@ -105,19 +105,19 @@ Partial Public Class OrderInputForm
                                 e.Handled = True
                                 wTypKnskSingleJoken.Initialize()
 
-                                If SystemFlags.gunyKNSK_INIT_URI_HIN = Definitions.genmKnskInitUriHin.TanJigyou Then
+                                If FK01.gunyKNSK_INIT_URI_HIN = FKDef.genmKnskInitUriHin.TanJigyou Then
                                     wTypKnskSingleJoken.JigyouCd = m_Tanto.JIGYOU_CD
-                                ElseIf SystemFlags.gunyKNSK_INIT_URI_HIN = Definitions.genmKnskInitUriHin.Toksk Then
+                                ElseIf FK01.gunyKNSK_INIT_URI_HIN = FKDef.genmKnskInitUriHin.Toksk Then
                                     wTypKnskSingleJoken.TokskCd = Me.txtTokskCd.Text
                                 End If
 
                                 '結果画面から戻った時に検索条件を復元
-                                ItemSearch.gusrFK02_HinCdTop = wZenbuHin
-                                If ItemSearch.FK02_Search_Hin(Me.txtEditorStr_Cd.Text, True, ItemSearch.UsageFlag.SiyoOn,
+                                FK02.gusrFK02_HinCdTop = wZenbuHin
+                                If FK02.FK02_Search_Hin(Me.txtEditorStr_Cd.Text, True, FK02.FK02Siyokbn.SiyoOn,
                                                         wTypKnskSingleJoken.TokskCd, "",
                                                         wTypKnskSingleJoken.JigyouCd, 0, 0, 0, 0, 0, 0, 0) = 0 Then
-                                    m_MeisaiInput_Hin = ItemSearch.gusrFK02_Hin
-                                    Me.txtEditorStr_Cd.Text = ItemSearch.gusrFK02_Hin.HIN_CD
+                                    m_MeisaiInput_Hin = FK02.gusrFK02_Hin
+                                    Me.txtEditorStr_Cd.Text = FK02.gusrFK02_Hin.HIN_CD
                                     Me.txtEditorStr_Cd.Modified = True      'EditorUpdateFromCell()で次の行に移るために必要
                                     Me.CellUpdateFromEditor(Nothing)
                                     Me.txtEditorStr_Cd.Modified = False
@@ -217,10 +217,10 @@ Partial Public Class OrderInputForm
                             ' The search runs only for this row category; other rows let F4
                             ' through to FncItiranKeyDown.
                             If wRetu47Val = "490" Then
-                                If ItemSearch.FK02_Search_Tekiyou(Me.txtTekiCd.Text, True) = 0 Then
+                                If FK02.FK02_Search_Tekiyou(Me.txtTekiCd.Text, True) = 0 Then
                                     ' The comparison is with the code before the search, so
                                     ' picking the same code leaves the update button as it was.
-                                    If Me.txtTekiCd.Text <> ItemSearch.gusrFK02_Tekiyou.TEKI_CD Then
+                                    If Me.txtTekiCd.Text <> FK02.gusrFK02_Tekiyou.TEKI_CD Then
                                         '検索により該当データがあった場合（検索条件に対してcell値が異なっていた場合）は更新ボタンを押せる状態にする
                                         ChangeKosinBtnStateToCanUse()
                                     End If
@@ -230,7 +230,7 @@ Partial Public Class OrderInputForm
                                     ' The concatenated NM1 and NM2 are written straight into field
                                     ' 5 of this record, not through the editor text.
                                     SpdComm.SetCellValue_String(Me.spd1_Main, wRow + m_SpdInfo.Fld(5).Dan, m_SpdInfo.Fld(5).Retu,
-                                                                ItemSearch.gusrFK02_Tekiyou.TEKI_NM1 & ItemSearch.gusrFK02_Tekiyou.TEKI_NM2, True)
+                                                                FK02.gusrFK02_Tekiyou.TEKI_NM1 & FK02.gusrFK02_Tekiyou.TEKI_NM2, True)
                                 End If
 
                                 '2023/08/08 キーアクションの修正 ADD START
@@ -270,15 +270,15 @@ Partial Public Class OrderInputForm
                             e.Handled = True
                             ' The warehouse search is narrowed by m_Tanto.JIGYOU_CD. The Space
                             ' branch below repeats this one, and the two must stay alike.
-                            If ItemSearch.FK02_Search_Souko(Me.txtEditorStr_Nm.Text, True, ItemSearch.UsageFlag.SiyoOn, m_Tanto.JIGYOU_CD) = 0 Then
+                            If FK02.FK02_Search_Souko(Me.txtEditorStr_Nm.Text, True, FK02.FK02Siyokbn.SiyoOn, m_Tanto.JIGYOU_CD) = 0 Then
                                 With m_MeisaiInput_Souko
                                     ' Initialize drops any earlier warehouse before the trimmed
                                     ' result is stored. The editor itself gets SOUKO_CD untrimmed.
                                     .Initialize()
-                                    .SOUKO_CD = ItemSearch.gusrFK02_Souko.SOUKO_CD.Trim
-                                    .SOUKO_RM = ItemSearch.gusrFK02_Souko.SOUKO_RM.Trim
-                                    .Souko_JIGYOU_CD = ItemSearch.gusrFK02_Souko.JIGYOU_CD.Trim
-                                    Me.txtEditorStr_Nm.Text = ItemSearch.gusrFK02_Souko.SOUKO_CD
+                                    .SOUKO_CD = FK02.gusrFK02_Souko.SOUKO_CD.Trim
+                                    .SOUKO_RM = FK02.gusrFK02_Souko.SOUKO_RM.Trim
+                                    .Souko_JIGYOU_CD = FK02.gusrFK02_Souko.JIGYOU_CD.Trim
+                                    Me.txtEditorStr_Nm.Text = FK02.gusrFK02_Souko.SOUKO_CD
                                     Me.txtEditorStr_Nm.Modified = True      'EditorUpdateFromCell()で次の行に移るために必要
                                     Me.CellUpdateFromEditor(Nothing)
                                     Me.txtEditorStr_Nm.Modified = False
@@ -293,8 +293,8 @@ Partial Public Class OrderInputForm
                                 ' editor text. The editor then shows the name, SIRSK_RM.
                                 wSirsk_Cd = SpdComm.GetCellValue_String(Me.spd1_Main, wRow + .Dan, .Retu)
                             End With
-                            If ItemSearch.FK02_Search_Sirsk(wSirsk_Cd, True, ItemSearch.UsageFlag.SiyoOn, m_sKnskInitJigyouCd) = 0 Then
-                                m_MeisaiInput_Sirsk = ItemSearch.gusrFK02_Sirsk
+                            If FK02.FK02_Search_Sirsk(wSirsk_Cd, True, FK02.FK02Siyokbn.SiyoOn, m_sKnskInitJigyouCd) = 0 Then
+                                m_MeisaiInput_Sirsk = FK02.gusrFK02_Sirsk
                                 Me.txtEditorStr_Nm.Text = m_MeisaiInput_Sirsk.SIRSK_RM
                                 Me.txtEditorStr_Nm.Modified = True      'EditorUpdateFromCell()で次の行に移るために必要
                                 Me.CellUpdateFromEditor(Nothing)
@@ -309,13 +309,13 @@ Partial Public Class OrderInputForm
                         ' This matches the F4 branch for fields 22 and 37; keep both in step.
                         Case 22             '在庫
                             e.Handled = True
-                            If ItemSearch.FK02_Search_Souko(Me.txtEditorStr_Nm.Text, True, ItemSearch.UsageFlag.SiyoOn, m_Tanto.JIGYOU_CD) = 0 Then
+                            If FK02.FK02_Search_Souko(Me.txtEditorStr_Nm.Text, True, FK02.FK02Siyokbn.SiyoOn, m_Tanto.JIGYOU_CD) = 0 Then
                                 With m_MeisaiInput_Souko
                                     .Initialize()
-                                    .SOUKO_CD = ItemSearch.gusrFK02_Souko.SOUKO_CD.Trim
-                                    .SOUKO_RM = ItemSearch.gusrFK02_Souko.SOUKO_RM.Trim
-                                    .Souko_JIGYOU_CD = ItemSearch.gusrFK02_Souko.JIGYOU_CD.Trim
-                                    Me.txtEditorStr_Nm.Text = ItemSearch.gusrFK02_Souko.SOUKO_CD
+                                    .SOUKO_CD = FK02.gusrFK02_Souko.SOUKO_CD.Trim
+                                    .SOUKO_RM = FK02.gusrFK02_Souko.SOUKO_RM.Trim
+                                    .Souko_JIGYOU_CD = FK02.gusrFK02_Souko.JIGYOU_CD.Trim
+                                    Me.txtEditorStr_Nm.Text = FK02.gusrFK02_Souko.SOUKO_CD
                                     Me.txtEditorStr_Nm.Modified = True      'EditorUpdateFromCell()で次の行に移るために必要
                                     Me.CellUpdateFromEditor(Nothing)
                                     Me.txtEditorStr_Nm.Modified = False
@@ -328,8 +328,8 @@ Partial Public Class OrderInputForm
                             With m_SpdInfo.Fld(56)
                                 wSirsk_Cd = SpdComm.GetCellValue_String(Me.spd1_Main, wRow + .Dan, .Retu)
                             End With
-                            If ItemSearch.FK02_Search_Sirsk(wSirsk_Cd, True, ItemSearch.UsageFlag.SiyoOn, m_sKnskInitJigyouCd) = 0 Then
-                                m_MeisaiInput_Sirsk = ItemSearch.gusrFK02_Sirsk
+                            If FK02.FK02_Search_Sirsk(wSirsk_Cd, True, FK02.FK02Siyokbn.SiyoOn, m_sKnskInitJigyouCd) = 0 Then
+                                m_MeisaiInput_Sirsk = FK02.gusrFK02_Sirsk
                                 Me.txtEditorStr_Nm.Text = m_MeisaiInput_Sirsk.SIRSK_RM
                                 Me.txtEditorStr_Nm.Modified = True      'EditorUpdateFromCell()で次の行に移るために必要
                                 Me.CellUpdateFromEditor(Nothing)

@@ -1,5 +1,5 @@
 Partial Class OrderInputForm
-    Inherits MiteRio.CommonFormBase
+    Inherits MiteRio.FRM_COM01_001
 
     Friend WithEvents txtMitNo As MiteRio.Ctl_GcColorText
     Friend WithEvents DropDownButton1 As GrapeCity.Win.Editors.DropDownButton
@@ -26,7 +26,7 @@ Partial Class OrderInputForm
     Private m_Yobidasimoto_Handle As Integer = 0
     Private m_IsSkip_GenkakeFl As Boolean = False
     Private m_SyukkaByJMeiSeq As New List(Of typSyukkaByJMeiSeq)
-    Private m_TaxLineOldData As New List(Of OrderClass.OrderDetail)
+    Private m_TaxLineOldData As New List(Of CLS_D06_Jyu.gtypJyuBd)
     Private _taxItemCategoryCode As String = ""
     Private m_sKnskInitJigyouCd As String = ""
     Private m_grpHdHeight As Integer = 0
@@ -67,14 +67,14 @@ Partial Class OrderInputForm
                 Return
             End If
             With m_Kengen
-                .Syokai = SystemFlags.FK01_Kengen_CanSyokai(-1)
-                .Add = SystemFlags.FK01_Kengen_CanAdd(-1)
-                .Edit = SystemFlags.FK01_Kengen_CanEdit(-1)
-                .Delete = SystemFlags.FK01_Kengen_CanDelete(-1)
+                .Syokai = FK01.FK01_Kengen_CanSyokai(-1)
+                .Add = FK01.FK01_Kengen_CanAdd(-1)
+                .Edit = FK01.FK01_Kengen_CanEdit(-1)
+                .Delete = FK01.FK01_Kengen_CanDelete(-1)
             End With
-            _quoteData = New CLS_D01_Mit(SystemFlags.gcnnMain)
-            _orderData = New OrderClass(SystemFlags.gcnnMain)
-            m_clsToksk = New CLS_M32_Toksk(SystemFlags.gcnnMain)
+            _quoteData = New CLS_D01_Mit(FK01.gcnnMain)
+            _orderData = New CLS_D06_Jyu(FK01.gcnnMain)
+            m_clsToksk = New CLS_M32_Toksk(FK01.gcnnMain)
             titleMenu.Visible = True
             SetMyTitleMenu()
         Catch ex As Exception
@@ -94,7 +94,7 @@ Partial Class OrderInputForm
         Dim iniValue As String = ""
         Dim isOk As Boolean = False
         Try
-            ret = SystemFlags.FK01_UpdateActivePG(SystemFlags.gstrPgID, Me.Handle, errMsg)
+            ret = FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, errMsg)
             If ret < 0 Then
                 Return
             End If
@@ -103,7 +103,7 @@ Partial Class OrderInputForm
                 Return
             End If
 
-            ret = IniFileHelper.Com05_IniGet(SystemFlags.gstrMyPgIniFullPath, Me.Name, "spdWidth", iniValue)
+            ret = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "spdWidth", iniValue)
             If ret = 0 Then
                 Dim widths() As String = iniValue.Split(","c)
                 For col As Integer = 0 To DetailSpread.ActiveSheet.ColumnCount - 1
@@ -113,7 +113,7 @@ Partial Class OrderInputForm
                 Next
             End If
 
-            ret = TaxRateModule.FK14_SetKazeiInfo(m_KazeiAll, errMsg)
+            ret = MDL_FK14.FK14_SetKazeiInfo(m_KazeiAll, errMsg)
             If ret <> 0 Then
                 If ret = 15 Then
                     errMsg = "システムエラーです。" & vbCrLf & "（課税区分マスタのデータが空です。）"
@@ -121,14 +121,14 @@ Partial Class OrderInputForm
                 Return
             End If
 
-            ret = ItemSearch.FK02_Search_Hin(SystemFlags.gunyZEI_CD, False, ItemSearch.UsageFlag.SiyoAll, "", "", "", 0, 0, 0, 0, 0, 0, 0)
+            ret = FK02.FK02_Search_Hin(FK01.gunyZEI_CD, False, FK02.FK02Siyokbn.SiyoAll, "", "", "", 0, 0, 0, 0, 0, 0, 0)
             If ret = 0 Then
-                _taxItemCategoryCode = ItemSearch.gusrFK02_Hin.HIN_SYU_CD_JYU
+                _taxItemCategoryCode = FK02.gusrFK02_Hin.HIN_SYU_CD_JYU
             ElseIf ret < 0 Then
                 Return
             End If
 
-            ret = SlipMaster.FK07_SetDenkuLst("4", m_DenkuJyu, cboEditor_Denku, errMsg, 1, "", False)
+            ret = FK07.FK07_SetDenkuLst("4", m_DenkuJyu, cboEditor_Denku, errMsg, 1, "", False)
             If ret <> 0 Then
                 If ret = 15 Then
                     errMsg = "システムエラーです。" & vbCrLf & "（伝区マスタのデータが不足しています。）"
@@ -136,35 +136,35 @@ Partial Class OrderInputForm
                 Return
             End If
 
-            ret = SlipMaster.FK07_SetHinsyuLst("4", m_Hinsyu, cboEditor_Hinsyu, errMsg, "", True)
+            ret = FK07.FK07_SetHinsyuLst("4", m_Hinsyu, cboEditor_Hinsyu, errMsg, "", True)
             If ret < 0 Then
                 Return
             End If
 
-            ret = SlipMaster.FK07_SetTaniLst(m_Tani, cboEditor_Tani, errMsg, "", True)
+            ret = FK07.FK07_SetTaniLst(m_Tani, cboEditor_Tani, errMsg, "", True)
             If ret < 0 Then
                 Return
             End If
 
-            ret = SlipMaster.FK07_SetKazeiLst(Definitions.genmZeibun.Uriage, m_KazeiUri, cboEditor_Kazei, errMsg, False)
+            ret = FK07.FK07_SetKazeiLst(FKDef.genmZeibun.Uri, m_KazeiUri, cboEditor_Kazei, errMsg, False)
             If ret < 0 Then
                 Return
             End If
 
             With m_KjnDate
                 .Initialize()
-                .StartUpSysYmd = SystemFlags.gcnnMain.GetSvrTime(True)
+                .StartUpSysYmd = FK01.gcnnMain.GetSvrTime(True)
                 .DefaultDenYmd = .StartUpSysYmd
             End With
             m_PreVal.Initialize()
             m_GamenKyoka.Initialize()
 
-            If SystemFlags.gunyKNSK_INIT_JIGYOU = Definitions.genmKnskInitJigyou.LoginJigyou Then
-                m_sKnskInitJigyouCd = SystemFlags.gstrInpJigyou
+            If FK01.gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
+                m_sKnskInitJigyouCd = FK01.gstrInpJigyou
             End If
 
             With m_Saiban
-                ret = SystemFlags.FK01_GetSaiban_Jyu(False, False, False, m_KjnDate.StartUpSysYmd, .SAIBANHOU, .DATA_NO, .DEN_NO, errMsg, .MIN_NO, .MAX_NO)
+                ret = FK01.FK01_GetSaiban_Jyu(False, False, False, m_KjnDate.StartUpSysYmd, .SAIBANHOU, .DATA_NO, .DEN_NO, errMsg, .MIN_NO, .MAX_NO)
             End With
             If ret <> 0 Then
                 Return
@@ -198,45 +198,45 @@ Partial Class OrderInputForm
                 Return
             End If
 
-            ret = IniFileHelper.Com05_IniGet(SystemFlags.gstrMyPgIniFullPath, Me.Name, "WindowState", iniValue)
+            ret = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", iniValue)
             If ret = 0 AndAlso IsNumeric(iniValue) Then
                 Select Case CInt(iniValue)
                     Case 1
                     Case 2
                         WindowState = FormWindowState.Maximized
                     Case Else
-                        ret = IniFileHelper.Com05_IniGet(SystemFlags.gstrMyPgIniFullPath, Me.Name, "GamenLeft", iniValue)
+                        ret = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", iniValue)
                         If ret = 0 AndAlso IsNumeric(iniValue) Then
                             Me.Left = CInt(iniValue)
                         End If
-                        ret = IniFileHelper.Com05_IniGet(SystemFlags.gstrMyPgIniFullPath, Me.Name, "GamenTop", iniValue)
+                        ret = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", iniValue)
                         If ret = 0 AndAlso IsNumeric(iniValue) Then
                             Me.Top = CInt(iniValue)
                         End If
-                        ret = IniFileHelper.Com05_IniGet(SystemFlags.gstrMyPgIniFullPath, Me.Name, "GamenWidth", iniValue)
+                        ret = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", iniValue)
                         If ret = 0 AndAlso IsNumeric(iniValue) Then
                             Me.Width = CInt(iniValue)
                         End If
-                        ret = IniFileHelper.Com05_IniGet(SystemFlags.gstrMyPgIniFullPath, Me.Name, "GamenHeight", iniValue)
+                        ret = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", iniValue)
                         If ret = 0 AndAlso IsNumeric(iniValue) Then
                             Me.Height = CInt(iniValue)
                         End If
                 End Select
             End If
 
-            ret = SystemFlags.FK01_GetKengen(C_HTUINP_PGID, SystemFlags.gstrInpMan, _permissionKind, errMsg)
+            ret = FK01.FK01_GetKengen(C_HTUINP_PGID, FK01.gstrInpMan, _permissionKind, errMsg)
             If ret <> 0 Then
                 Return
             End If
-            ret = SystemFlags.FK01_GetKengen(C_MITLST_PGID, SystemFlags.gstrInpMan, m_nKyokaKbn_MitLst, errMsg)
+            ret = FK01.FK01_GetKengen(C_MITLST_PGID, FK01.gstrInpMan, m_nKyokaKbn_MitLst, errMsg)
             If ret <> 0 Then
                 Return
             End If
-            ret = SystemFlags.FK01_GetKengen(C_SYUKKOLST_PGID, SystemFlags.gstrInpMan, m_nKyokaKbn_SyukkoLst, errMsg)
+            ret = FK01.FK01_GetKengen(C_SYUKKOLST_PGID, FK01.gstrInpMan, m_nKyokaKbn_SyukkoLst, errMsg)
             If ret <> 0 Then
                 Return
             End If
-            ret = SystemFlags.FK01_GetKengen(C_MITDSP_PGID, SystemFlags.gstrInpMan, m_nKyokaKbn_MitDsp, errMsg)
+            ret = FK01.FK01_GetKengen(C_MITDSP_PGID, FK01.gstrInpMan, m_nKyokaKbn_MitDsp, errMsg)
             If ret <> 0 Then
                 Return
             End If
@@ -251,9 +251,9 @@ Partial Class OrderInputForm
             txtTokskNm2.Text = ""
             lblZeiKbn.Text = ""
 
-            If SystemFlags.gstrAddParam.Length = 4 AndAlso IsNumeric(SystemFlags.gstrAddParam(1)) AndAlso SystemFlags.gstrAddParam(2) = "即時修正" AndAlso IsNumeric(SystemFlags.gstrAddParam(3)) AndAlso (m_Kengen.Edit Or m_Kengen.Syokai) Then
-                m_Yobidasimoto_Handle = CInt(SystemFlags.gstrAddParam(1))
-                SubModeQuickEdit_2(CInt(SystemFlags.gstrAddParam(3)), MyMode.Edit3)
+            If FK01.gstrAddParam.Length = 4 AndAlso IsNumeric(FK01.gstrAddParam(1)) AndAlso FK01.gstrAddParam(2) = "即時修正" AndAlso IsNumeric(FK01.gstrAddParam(3)) AndAlso (m_Kengen.Edit Or m_Kengen.Syokai) Then
+                m_Yobidasimoto_Handle = CInt(FK01.gstrAddParam(1))
+                SubModeQuickEdit_2(CInt(FK01.gstrAddParam(3)), MyMode.Edit3)
             ElseIf m_Kengen.Add Then
                 EnterAddMode()
             ElseIf m_Kengen.Edit Or m_Kengen.Syokai Then

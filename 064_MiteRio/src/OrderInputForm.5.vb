@@ -1,11 +1,11 @@
 Imports GrapeCity.Win.Editors
 Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
-Imports MiteRio.Definitions
-Imports MiteRio.SystemFlags
+Imports MiteRio.FKDef
+Imports MiteRio.FK01
 
 Partial Public Class OrderInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
     '**************************************
     '   定数定義
     '**************************************

@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On
 
 Partial Public Class OrderInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "定数定義"
 #End Region
@@ -307,19 +307,19 @@ Partial Public Class OrderInputForm
                         Case fldAll.DtSyukkasu
                             .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = 0
                         Case fldAll.Syukkasu_Mi
-                            .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = Definitions.genmSyukkaFl.Mi
+                            .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = FKDef.genmSyukkaFl.Mi
                         Case fldAll.Zaikosu_Mi
                             .CellStyleNm = C_STYLENAME_SUR : .ValueAsNewRow = 0
                         Case fldAll.Zaikoyouhi
                             .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
                         Case fldAll.Zaikoyouhi_Henko
-                            .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = Definitions.genmZaikoYouhi.NotNeed
+                            .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = FKDef.genmZaikoYouhi.NotNeed
                         Case fldAll.Genkahou
-                            .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = Definitions.genmGenkaHou.StandardCost
+                            .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = FKDef.genmGenkaHou.StandardCost
                         Case fldAll.Surkanrikbn
-                            .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = Definitions.genmSurKanriKbn.KanriSur
+                            .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = FKDef.genmSurKanriKbn.KanriSur
                         Case fldAll.KngHsuFl
-                            .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = Definitions.genmKngHsuFl.Down
+                            .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = FKDef.genmKngHsuFl.Down
                         Case fldAll.UritankaMototan
                             .CellStyleNm = C_STYLENAME_TANKA : .ValueAsNewRow = Decimal.Zero
                         Case fldAll.UritankaHiraganatan
@@ -333,9 +333,9 @@ Partial Public Class OrderInputForm
                         Case fldAll.MetukeSu
                             .CellStyleNm = C_STYLENAME_METUKE : .ValueAsNewRow = Decimal.Zero
                         Case fldAll.DtLotFl
-                            .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = Definitions.genmLotFl.Normal
+                            .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = FKDef.genmLotFl.Normal
                         Case fldAll.DtJuryouHasuFl
-                            .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = Definitions.genmJurHsuFl.MarumeJis
+                            .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = FKDef.genmJurHsuFl.MarumeJis
                         Case fldAll.DtHachuu_no
                             .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
                         Case fldAll.DtHachuu_gyou_no
@@ -397,7 +397,7 @@ Partial Public Class OrderInputForm
             LM_FncBtnText.Clear()
 
             'ショートカットキーの設定
-            Call ControlDefaults.SetShortcuts(Me, GcShortcut1, LM_FncBtnText.ToArray, False)
+            Call CtlDef.SetShortcuts(Me, GcShortcut1, LM_FncBtnText.ToArray, False)
 
             Return 0
 

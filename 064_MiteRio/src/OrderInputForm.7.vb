@@ -5,7 +5,7 @@ Imports FarPoint.Win.Spread.Model
 Imports FarPoint.Win.Spread.Model.CellRange
 
 Partial Public Class OrderInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     ' スキップ設定を行ったかどうかのフラグ
 
@@ -40,9 +40,9 @@ Partial Public Class OrderInputForm
             strSQL = strSQL & " A.SIYO_KBN = 1 AND"
             ' Single quotes in the company code are doubled so they cannot end the SQL literal
             ' early.
-            strSQL = strSQL & " A.KAISYA_CD = '" & Replace(SystemFlags.gstrKaiCd, "'", "''") & "' "
+            strSQL = strSQL & " A.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
             ds = New DataSet
-            r = SystemFlags.gcnnMain.ExecuteAdapter(strSQL, ds, "")
+            r = FK01.gcnnMain.ExecuteAdapter(strSQL, ds, "")
             If r <> Com01Def.Com01Err.Ok Then
                 ' An Inv result counts as success. The method returns 0 and every tab stop and
                 ' IsSkip flag stays as it was.
@@ -305,7 +305,7 @@ Partial Public Class OrderInputForm
 
     End Function
 
-    Private Sub ChangeVisible_cboDenkuList(PI_GenkakeFl As Definitions.genmGenKakeFl)
+    Private Sub ChangeVisible_cboDenkuList(PI_GenkakeFl As FKDef.genmGenKakeFl)
         Dim i As Integer
 
         ' Items in cboEditor_Denku must be in the same order as m_DenkuJyu, and there must be at
@@ -314,9 +314,9 @@ Partial Public Class OrderInputForm
         For i = 0 To m_DenkuJyu.Length - 1
 
             Select Case m_DenkuJyu(i).GENKAKE_FL
-                ' Slip types marked Kake_Cash_Nash stay visible for both cash and credit sales.
+                ' Slip types marked None stay visible for both cash and credit sales.
                 ' Any other type is shown only when it matches PI_GenkakeFl.
-                Case Definitions.genmGenKakeFl.Kake_Cash_Nash, PI_GenkakeFl
+                Case FKDef.genmGenKakeFl.None, PI_GenkakeFl
                     cboEditor_Denku.Items(i).Visible = True
                 Case Else
                     cboEditor_Denku.Items(i).Visible = False
@@ -386,7 +386,7 @@ Partial Public Class OrderInputForm
                 m_SpdInfo.Fld(31).IsDisp = False
 
                 ' The column header must have at least three rows for Rows(2) to exist.
-                If SystemFlags.gunyUSE_KOUSA = Definitions.genmTaniKousaFl.Disnable Then
+                If FK01.gunyUSE_KOUSA = FKDef.genmKyokaKbn.Nasi Then
                     spd1_Main.ColumnHeader.Rows(2).Visible = False
                 End If
 
@@ -424,7 +424,7 @@ Partial Public Class OrderInputForm
                 Next
 
 
-                If SystemFlags.gunyUSE_KOUSA = Definitions.genmTaniKousaFl.Disnable Then
+                If FK01.gunyUSE_KOUSA = FKDef.genmKyokaKbn.Nasi Then
                     spd1_Main.ColumnHeader.Rows(2).Visible = False
                 End If
 

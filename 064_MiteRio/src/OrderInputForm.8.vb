@@ -2,7 +2,7 @@ Imports FarPoint.Win.Spread
 Imports GrapeCity.Win.Editors
 
 Partial Public Class OrderInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 
 #Region "メニューの使用可否の制御"
@@ -18,7 +18,7 @@ Partial Public Class OrderInputForm
             Dim intROW_KEY_Old As Integer           'Keyの開始行
             Dim intROW_KEY_New As Integer           'Keyの開始行
             Dim intChk_Bottom As Integer            '行操作可能な最終行
-            Dim genmSyukkaFl As Definitions.genmSyukkaFl  '出荷完了フラグ
+            Dim genmSyukkaFl As FKDef.genmSyukkaFl  '出荷完了フラグ
             Dim DataKbn As Integer
             Dim KAKUTEI_DATE As Integer             '確定日
             Dim RENKEI_FL As Integer                '連携完了
@@ -75,7 +75,7 @@ Partial Public Class OrderInputForm
             End If
 
             'コピーチェック
-            genmSyukkaFl = Definitions.genmSyukkaFl.Mi    '出荷完了fl
+            genmSyukkaFl = FKDef.genmSyukkaFl.Mi    '出荷完了fl
             KAKUTEI_DATE = 0
             ' The flags are read from the block before the selected one. For the first block (key
             ' row 0) they keep their defaults of not shipped, KAKUTEI_DATE 0 and RENKEI_FL 0.
@@ -83,7 +83,7 @@ Partial Public Class OrderInputForm
                 '出荷完了fl
 
                 genmSyukkaFl = CType(SpdComm.GetCellValue_Integer( _
-                   spd1_Main, intROW_KEY_New - m_SpdInfo.DanSuu + m_SpdInfo.Fld(58).Dan, m_SpdInfo.Fld(58).Retu), Definitions.genmSyukkaFl)
+                   spd1_Main, intROW_KEY_New - m_SpdInfo.DanSuu + m_SpdInfo.Fld(58).Dan, m_SpdInfo.Fld(58).Retu), FKDef.genmSyukkaFl)
 
                 '確定日
                 KAKUTEI_DATE = CType(SpdComm.GetCellValue_Integer( _
@@ -98,7 +98,7 @@ Partial Public Class OrderInputForm
             ' Copy needs edit and row-move rights, a row past 0, and a preceding block that is not
             ' shipped and has zero KAKUTEI_DATE and RENKEI_FL.
             If m_GamenKyoka.EditValue And m_GamenKyoka.RowMov And PI_Row > 0 And _
-               genmSyukkaFl = Definitions.genmSyukkaFl.Mi And KAKUTEI_DATE = 0 And _
+               genmSyukkaFl = FKDef.genmSyukkaFl.Mi And KAKUTEI_DATE = 0 And _
                RENKEI_FL = 0 And DataKbn = 0 Then
                 Me.mnuRowCopy.Enabled = True
             Else
@@ -133,7 +133,7 @@ Partial Public Class OrderInputForm
             Select Case PI_Mode
                 ' On an init error every group is hidden and F5 to F11 are out of use.
                 Case MyMode.InitErr     'エラー時（メニューも禁止）
-                    SystemFlags.FK01_SetMenuItemEnable(titleMenu, "得意先債権情報を表示(&U)", False)
+                    FK01.FK01_SetMenuItemEnable(titleMenu, "得意先債権情報を表示(&U)", False)
                     With grpKey
                         .Enabled = False
                         .Visible = False
@@ -170,14 +170,14 @@ Partial Public Class OrderInputForm
 
 
                 Case MyMode.AddNew
-                    SystemFlags.FK01_SetMenuItemEnable(titleMenu, "得意先債権情報を表示(&U)", False)
+                    FK01.FK01_SetMenuItemEnable(titleMenu, "得意先債権情報を表示(&U)", False)
 
                     With grpKey     'キー部
                         .Enabled = True
                         .Visible = True
                         SetChildCtrlEnabled(pnlKey, True)   'キー部を使用可能にする。
                         '（キーを最初から入力可能な場合のみ）
-                        If m_Saiban.SAIBANHOU = Definitions.genmSaibanHou.Nyuryoku Then
+                        If m_Saiban.SAIBANHOU = FKDef.genmSaibanHou.Nyuryoku Then
                             lblJyuNo_Title.Text = "受注No"
                             OrderNoEditor.ReadOnly = False   '受注No
                         Else
@@ -230,7 +230,7 @@ Partial Public Class OrderInputForm
                 ' On the mode screens only the order number can be entered, and header and body
                 ' stay hidden.
                 Case MyMode.Edit2, MyMode.Delete2                         '訂正・削除モード表示（モード表示画面）
-                    SystemFlags.FK01_SetMenuItemEnable(titleMenu, "得意先債権情報を表示(&U)", False)
+                    FK01.FK01_SetMenuItemEnable(titleMenu, "得意先債権情報を表示(&U)", False)
 
                     With grpKey     'キー部
                         .Enabled = True
@@ -281,14 +281,14 @@ Partial Public Class OrderInputForm
                     SyoriBtnChg(SyoriBtnIdxCom.F11, SyoriBtnState.OutOfUse)
 
                 Case MyMode.Add2, MyMode.Edit3, MyMode.Delete_2 '新規・訂正・削除モード表示（データエントリー画面）
-                    SystemFlags.FK01_SetMenuItemEnable(titleMenu, "得意先債権情報を表示(&U)", True)
+                    FK01.FK01_SetMenuItemEnable(titleMenu, "得意先債権情報を表示(&U)", True)
 
                     With grpKey     'キー部
                         .Enabled = True
                         .Visible = True
                         SetChildCtrlEnabled(pnlKey, False)  'キー部を使用不能にする。
                         '受注No
-                        If PI_Mode = MyMode.Add2 And m_Saiban.SAIBANHOU = Definitions.genmSaibanHou.Nyuryoku Then
+                        If PI_Mode = MyMode.Add2 And m_Saiban.SAIBANHOU = FKDef.genmSaibanHou.Nyuryoku Then
                             ' Runs after the key panel was disabled, so this re-enable sticks. It
                             ' applies only in Add2 with typed numbering, and other key controls
                             ' stay disabled unless set below.
@@ -390,13 +390,13 @@ Partial Public Class OrderInputForm
                 Select Case PI_Mode
                     Case MyMode.AddNew, MyMode.Add2
                         .Text = "新規伝票"
-                        .BackColor = SystemFlags.gcolorModeNew
+                        .BackColor = FK01.gcolorModeNew
                     Case MyMode.Edit2, MyMode.Edit3
                         .Text = "伝票修正"
-                        .BackColor = SystemFlags.gcolorModeEdt
+                        .BackColor = FK01.gcolorModeEdt
                     Case MyMode.Delete2, MyMode.Delete_2
                         .Text = "伝票削除"
-                        .BackColor = SystemFlags.gcolorModeDel
+                        .BackColor = FK01.gcolorModeDel
 
                     Case Else
                         .Text = ""
@@ -478,7 +478,7 @@ Partial Public Class OrderInputForm
                 .BackColor = Color.Transparent
             Else
                 .Enabled = False
-                .BackColor = ControlDefaults.lockedBackColor
+                .BackColor = CtlDef.lockedBackColor
             End If
         End With
     End Sub
@@ -608,7 +608,7 @@ Partial Public Class OrderInputForm
                 m_curEditor.Focus()
             End If
             '------------------Mod Start   2016/10/12------------------
-            If SystemFlags.gkinoJYU_AUTO_TANKABOX And _
+            If FK01.gkinoJYU_AUTO_TANKABOX And _
                IsNumeric(m_curEditor.Tag) AndAlso _
                CType(m_curEditor.Tag(), Integer) = 34 AndAlso _
                m_curEditor.Focused = True Then

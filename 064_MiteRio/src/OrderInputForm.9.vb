@@ -2,7 +2,7 @@ Imports FarPoint.Win
 Imports GrapeCity
 
 Partial Public Class OrderInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "定数"
 #End Region
@@ -560,7 +560,7 @@ Partial Public Class OrderInputForm
 
             ' The sign checks below read m_DenkuJyu(wIdx). An index outside the array throws, and
             ' the message box shows the error instead of loading the value.
-            wIdx = ComboListLoader.FK07_GetDenkuIdx(m_DenkuJyu, w_DenkuKey)
+            wIdx = FK07.FK07_GetDenkuIdx(m_DenkuJyu, w_DenkuKey)
 
             ' The branch is chosen by the runtime type name as a string. A control class with
             ' another name matches no case and loads nothing.
@@ -681,7 +681,7 @@ Partial Public Class OrderInputForm
 
                             ' The index comes from m_Hinsyu, so the combo items must follow that
                             ' array's order.
-                            wIntValue = ComboListLoader.FK07_GetHinsyuIdx(m_Hinsyu, wStr1)
+                            wIntValue = FK07.FK07_GetHinsyuIdx(m_Hinsyu, wStr1)
 
                             With CType(m_curEditor, Ctl_GcColorCombo)
                                 .SelectedIndex = wIntValue
@@ -694,7 +694,7 @@ Partial Public Class OrderInputForm
 
                             ' The index comes from m_KazeiUri, so the combo items must follow that
                             ' array's order.
-                            wIntValue = ComboListLoader.GetTaxIndex(m_KazeiUri, wStr1)
+                            wIntValue = FK07.FK07_GetKazeiIdx(m_KazeiUri, wStr1)
 
                             With CType(m_curEditor, Ctl_GcColorCombo)
                                 .SelectedIndex = wIntValue

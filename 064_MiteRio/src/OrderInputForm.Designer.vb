@@ -1,5 +1,5 @@
 Partial Public Class OrderInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     'メモ: 以下のプロシージャは Windows フォーム デザイナーで必要です。
     'Windows フォーム デザイナーを使用して変更できます。  
@@ -820,14 +820,14 @@ Partial Public Class OrderInputForm
         Me.txtTikuCd.orgLabelNm1 = Nothing
         Me.txtTikuCd.orgLabelNm2 = Nothing
         Me.txtTikuCd.orgLabelRm = Me.lblTikuNm
-        Me.txtTikuCd.orgNeedHinKouseihinFl = ItemSearch.FK02Hin_KanseihinParam.All
-        Me.txtTikuCd.orgNeedHinKouseihinFlLock = ItemSearch.FK02Hin_KanseihinParam.All
-        Me.txtTikuCd.orgNeedHinLotFl = ItemSearch.FK02Hin_LotFlParam.All
-        Me.txtTikuCd.orgNeedHinLotLock = ItemSearch.FK02Hin_LotFlParam.All
+        Me.txtTikuCd.orgNeedHinKouseihinFl = FK02.FK02Hin_KanseihinParam.All
+        Me.txtTikuCd.orgNeedHinKouseihinFlLock = FK02.FK02Hin_KanseihinParam.All
+        Me.txtTikuCd.orgNeedHinLotFl = FK02.FK02Hin_LotFlParam.All
+        Me.txtTikuCd.orgNeedHinLotLock = FK02.FK02Hin_LotFlParam.All
         Me.txtTikuCd.orgNeedKeyDownSansyo = True
         Me.txtTikuCd.orgNeedValidCheck = True
         Me.txtTikuCd.orgNeedZaikoYou = False
-        Me.txtTikuCd.orgSiyoFlg = ItemSearch.UsageFlag.SiyoOn
+        Me.txtTikuCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoOn
         Me.txtTikuCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Tiku
         Me.txtTikuCd.Size = New System.Drawing.Size(75, 19)
         Me.txtTikuCd.TabIndex = 2

@@ -6,7 +6,7 @@ Option Explicit On
 ''' <remarks></remarks>
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class OrderInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
     <System.Diagnostics.DebuggerNonUserCode()> _
@@ -100,7 +100,7 @@ Partial Public Class OrderInputForm
     Private m_nKyokaKbn_MitDsp As Integer
 
     ''' <summary>受注データクラスを保持する</summary>
-    Private _orderData As OrderClass
+    Private _orderData As CLS_D06_Jyu
 
     ''' <summary>見積データクラスを保持する</summary>
     Private _quoteData As CLS_D01_Mit
@@ -108,22 +108,22 @@ Partial Public Class OrderInputForm
     ''' <summary>得意先情報クラスを保持する</summary>
     Private m_clsToksk As CLS_M32_Toksk
 
-    Private m_JyuOld As OrderClass.OrderHeader
-    Private m_JyuNew As OrderClass.OrderHeader
+    Private m_JyuOld As CLS_D06_Jyu.gtypJyuHd
+    Private m_JyuNew As CLS_D06_Jyu.gtypJyuHd
 
     '画面項目への得意先情報取り込み処理で「明細行をクリアして請求先を読み込む」にならないよう、得意先コード変更イベントを一時的にOFFする用。
     Private m_Toksk As CLS_M32_Toksk.gtypToksk '現在の請求先得意先コード
     Private _sequenceCustomerInfo As CLS_M32_Toksk.gtypToksk 'デフォルトの請求先得意先コード
 
     ''' <summary>請求先得意マスタに紐付く消費税区分マスタの税率情報一覧を保持する</summary>
-    Private m_KazeiAll() As TaxRateModule.TaxRateInfo
+    Private m_KazeiAll() As MDL_FK14.gtypFK14Kazei
     Private m_Saiban As typSaiban
 
 
-    Private m_Tanto As ItemSearch.gtypTanto_Rec    '生産ロット採番用に、採番より前に担当者コード検索する必要があったため追加
+    Private m_Tanto As FK02.gtypTanto_Rec    '生産ロット採番用に、採番より前に担当者コード検索する必要があったため追加
 
     ''' <summary>伝区コンボボックスに設定する候補一覧</summary>
-    Private m_DenkuJyu() As SlipMaster.gtypFK07Denku          '選択可能な伝区コード（受注用）を保持するリスト
+    Private m_DenkuJyu() As FK07.gtypFK07Denku          '選択可能な伝区コード（受注用）を保持するリスト
 
     ''' <summary>
     ''' This value is meaningful only after m_DenkuJyu has been loaded from the slip master.
@@ -131,18 +131,18 @@ Partial Public Class OrderInputForm
     Private m_nInitDenkuIdx As Integer   '伝区マスタから読み込んだ時、一番上の伝区コードのIdxを指す
 
     ''' <summary>品種コンボボックスに設定する候補一覧</summary>
-    Private m_Hinsyu() As SlipMaster.gtypFK07Hinsyu
+    Private m_Hinsyu() As FK07.gtypFK07Hinsyu
 
     ''' <summary>単位コンボボックスに設定する候補一覧</summary>
-    Private m_Tani() As SlipMaster.gtypFK07Tani
+    Private m_Tani() As FK07.gtypFK07Tani
 
     ''' <summary>消費税区分マスタに登録されている売上時の消費税区分名と消費税種別を保持する</summary>
-    Private m_KazeiUri() As SlipMaster.SalesTaxInfo
+    Private m_KazeiUri() As FK07.gtypFK07Kazei
 
     ''' <summary>保留項番</summary>
-    Private m_MeisaiInput_Hin As ItemSearch.gtypHin_Rec        '明細行データ入力のため追加
-    Private m_MeisaiInput_Souko As WarehouseData.gtypFK13SelData  '明細行データ入力のため追加
-    Private m_MeisaiInput_Sirsk As ItemSearch.gtypSirsk_Rec    '明細行データ入力のため追加
+    Private m_MeisaiInput_Hin As FK02.gtypHin_Rec        '明細行データ入力のため追加
+    Private m_MeisaiInput_Souko As FK13.gtypFK13SelData  '明細行データ入力のため追加
+    Private m_MeisaiInput_Sirsk As FK02.gtypSirsk_Rec    '明細行データ入力のため追加
 
     ''' <summary>EscKey用に直前入力値を保持する</summary>
     Private m_PreVal As typPreVal
@@ -159,7 +159,7 @@ Partial Public Class OrderInputForm
 
 
     Private m_KjnDate As typKjnDate
-    Private m_FK08UriTnkArg As UnitPriceCalculator.gtypFK08UriTnkArg
+    Private m_FK08UriTnkArg As FK08.gtypFK08UriTnkArg
 
     ''' <summary>在庫内訳を計上したかどうか</summary>
     Private m_ZaikoChecked() As typZaikoChecked

@@ -1,10 +1,10 @@
 Option Strict Off
 Option Explicit On
 
-Imports MiteRio.Definitions
+Imports MiteRio.FKDef
 
 Partial Public Class OrderInputForm
-    Inherits MiteRio.CommonFormBase
+    Inherits MiteRio.FRM_COM01_001
 
     '   //=== システム定数 ===================================================================
     '   //=== スプレッド情報構造体 ==========================================================
@@ -53,7 +53,7 @@ Partial Public Class OrderInputForm
             Dim WW_CUT_TNK_KBN As genmCutTnkKbn = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(1).Dan, m_SpdInfo.Fld(1).Retu)
             WW_DenkuCD = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(47).Dan, m_SpdInfo.Fld(47).Retu)
             ' The index into m_DenkuJyu found here supplies the price sign applied below.
-            Dim lngJyuren As Integer = SlipMaster.FK07_GetDenkuIdx(m_DenkuJyu, WW_DenkuCD)
+            Dim lngJyuren As Integer = FK07.FK07_GetDenkuIdx(m_DenkuJyu, WW_DenkuCD)
             '<-------------------- #1450 Mod Start 2016/09/23 -------------------->
             Dim WW_BIN_CD As String = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(4).Dan, m_SpdInfo.Fld(4).Retu)
             '<-------------------- #1450 Mod End 2016/09/23 ---------------------->
@@ -106,9 +106,9 @@ Partial Public Class OrderInputForm
             ' The price master is consulted only for slip codes "410" and "420". The lookup's
             ' return value is not checked here.
             If WW_DenkuCD = "410" OrElse WW_DenkuCD = "420" Then
-                Dim fk08SorceTable As UnitPriceCalculator.FK08GetUriTnk_SorceTable = UnitPriceCalculator.FK08GetUriTnk_SorceTable.None
+                Dim fk08SorceTable As FK08.FK08GetUriTnk_SorceTable = FK08.FK08GetUriTnk_SorceTable.None
 
-                UnitPriceCalculator.GetUriTnk(m_FK08UriTnkArg, txtNounyuCd.Text, WW_BIN_CD, W_HEAT_NO, WW_KIZAI_CD, W_KEIJYOSU, WW_KEIJYOU_HOHOU, WW_TAN_ONOFF, WW_URITAN_ONOFF, txtDenYmd.Text.Trim, W_DAN_U_JYUR, W_URIAGE_KIN, WW_CUT_TNK_KBN, WW_UriKin, fk08SorceTable, genmKakerituYouhi.Need)
+                FK08.GetUriTnk(m_FK08UriTnkArg, txtNounyuCd.Text, WW_BIN_CD, W_HEAT_NO, WW_KIZAI_CD, W_KEIJYOSU, WW_KEIJYOU_HOHOU, WW_TAN_ONOFF, WW_URITAN_ONOFF, txtDenYmd.Text.Trim, W_DAN_U_JYUR, W_URIAGE_KIN, WW_CUT_TNK_KBN, WW_UriKin, fk08SorceTable, genmKakerituYouhi.Need)
                 ' When TAX_PROC_FL is DenUti, the looked-up price is treated as tax-inclusive and
                 ' replaced by the result, rounded by the customer's KNG_HSU_FL.
                 If m_Target.TAX_PROC_FL = genmTaxProcFl.DenUti Then
@@ -308,20 +308,20 @@ Partial Public Class OrderInputForm
             End If
 
             '単価入力有 　自動計算対応 2015/4/24
-            If SystemFlags.gunyTOKHIN_TANKA_KBN >= genmTOKHIN_TANKA_KBN.Need Then
+            If FK01.gunyTOKHIN_TANKA_KBN >= genmTokhinTankaKbn.TokHin Then
                 If WW_DenkuCD = "410" OrElse WW_DenkuCD = "420" Then
                     ' An empty bin code skips the lookup, so the row keeps its current price.
                     If WW_BIN_CD <> "" Then
                         Dim WW_UriTanka As Decimal = 0
-                        Dim fk08SorceTable As UnitPriceCalculator.FK08GetUriTnk_SorceTable = UnitPriceCalculator.FK08GetUriTnk_SorceTable.None
+                        Dim fk08SorceTable As FK08.FK08GetUriTnk_SorceTable = FK08.FK08GetUriTnk_SorceTable.None
                         ' Only a zero return is acted on. Any other return leaves the price
                         ' untouched.
-                        If UnitPriceCalculator.GetUriTnk(m_FK08UriTnkArg, txtNounyuCd.Text, WW_BIN_CD, W_HEAT_NO, WW_KIZAI_CD, W_KEIJYOSU,
+                        If FK08.GetUriTnk(m_FK08UriTnkArg, txtNounyuCd.Text, WW_BIN_CD, W_HEAT_NO, WW_KIZAI_CD, W_KEIJYOSU,
                                           WW_KEIJYOU_HOHOU, WW_TanUmu, WW_UriTanUmu, txtDenYmd.Text.Trim,
                                           WW_SIYO_INSU, WW_TEKI_JYURYOU, W_CUT_TNK_KBN, WW_UriTanka, fk08SorceTable, genmKakerituYouhi.Need) = 0 Then
                             ' Only a price from the SurTnk source that differs from Fld(34)
                             ' replaces it. Any other result keeps the price already on the row.
-                            If fk08SorceTable = UnitPriceCalculator.FK08GetUriTnk_SorceTable.SurTnk AndAlso Not (WW_UriTanka = WW_URIAGE_TANKA) Then
+                            If fk08SorceTable = FK08.FK08GetUriTnk_SorceTable.SurTnk AndAlso Not (WW_UriTanka = WW_URIAGE_TANKA) Then
                                 WW_URIAGE_TANKA = WW_UriTanka
                                 If m_Target.TAX_PROC_FL = genmTaxProcFl.DenUti Then
                                     '売上単価を税込単価として単価(売上)を計算

@@ -298,7 +298,7 @@ Public Class SalesUnitPriceForm
         Try
             PO_ErrMsg = ""
             L_KeyList.Clear()
-            ControlDefaults.SetShortcuts(Me, Me.GcShortcut1, L_KeyList.ToArray, True)
+            CtlDef.SetShortcuts(Me, Me.GcShortcut1, L_KeyList.ToArray, True)
 
             RtnInt = 0
         Catch ex As Exception

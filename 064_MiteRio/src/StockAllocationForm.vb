@@ -51,16 +51,16 @@ Public Class StockAllocationForm
     Private m_HenkoFlg As Boolean = False
     Private m_Hijyu As Decimal
     Private m_Metuke As Decimal
-    Private m_JurKeiFl As Definitions.genmJurKeiFl
-    Private m_JurHsuFl As Definitions.genmJurHsuFl
+    Private m_JurKeiFl As FKDef.genmJurKeiFl
+    Private m_JurHsuFl As FKDef.genmJurHsuFl
     Private m_OutRangeFl As Boolean = False
 
     Public Sub New(ByVal PI_SerachJoken As InventoryCalculator.typZaikoCalcInfo,
                    ByVal PO_ListMeisaiinpInfo As List(Of InventoryCalculator.typZaikoCalcInfo),
                    ByVal PI_Hijyu As Decimal,
                    ByVal PI_Metuke As Decimal,
-                   ByVal PI_JyuKeiFL As Definitions.genmJurKeiFl,
-                   ByVal PI_JutHsuFl As Definitions.genmJurHsuFl)
+                   ByVal PI_JyuKeiFL As FKDef.genmJurKeiFl,
+                   ByVal PI_JutHsuFl As FKDef.genmJurHsuFl)
 
         Dim strMsg As String
 
@@ -103,7 +103,7 @@ Public Class StockAllocationForm
 
             ' The third dimension is shown only when it is in use. SpdDataSetting applies the same
             ' rule to the grid column.
-            If SystemFlags.gunyUSE_SUNPOU_3 = Definitions.genmUnyouInfo.NonUse Then
+            If FK01.gunyUSE_SUNPOU_3 = FKDef.genmKyokaKbn.Nasi Then
                 lblSearchSunpou3_Title.Visible = False
                 txtSunpou3.Visible = False
             Else
@@ -146,7 +146,7 @@ Public Class StockAllocationForm
             '自動色変更から指定コントロール
             objCtlComp.Clear()
             objCtlComp.Add("txtEditorNum")
-            Call ControlDefaults.SetShortcuts(Me, GcShortcut1, objCtlComp.ToArray, True)
+            Call CtlDef.SetShortcuts(Me, GcShortcut1, objCtlComp.ToArray, True)
 
             intRtn = 0
 
@@ -420,7 +420,7 @@ Public Class StockAllocationForm
             Case enmCol.Siyo_Insu
                 With txtEditorNum
                     ' This range matches the quantity style, so a negative usage is accepted.
-                    .SetInputFields(7, SystemFlags.gKetaSUR_SYOSU_DISP, "")
+                    .SetInputFields(7, FK01.gKetaSUR_SYOSU_DISP, "")
                     .orgMaxValue = 9999999
                     .orgMinValue = -9999999
                 End With
@@ -505,7 +505,7 @@ Public Class StockAllocationForm
                     ' btnOK_Click selects rows by a HenkoFlg of "1". SpdDataSetting resets it to 0
                     ' on every load.
                     .Cells(m_curRow, enmCol.HenkoFlg).Value = "1" '行変更とする
-                    .RowHeader.Rows(m_curRow).BackColor = SystemFlags.gcolorChangeRow
+                    .RowHeader.Rows(m_curRow).BackColor = FK01.gcolorChangeRow
                     m_HenkoFlg = True
                 End If
 
@@ -588,7 +588,7 @@ Public Class StockAllocationForm
 
         Try
             ' While a drop-down is open, the keys belong to it and are not used for navigation.
-            If ControlDefaults.GetCustomControlIsDroppedDown(sender) = True Then Exit Try
+            If CtlDef.GetCustomControlIsDroppedDown(sender) = True Then Exit Try
 
             Select Case e.KeyCode
                 Case Keys.Enter
@@ -781,7 +781,7 @@ Public Class StockAllocationForm
             ' Marks the row at m_curRow as changed, in the same way as a quantity edit, so that OK
             ' writes it back.
             .Cells(m_curRow, enmCol.HenkoFlg).Value = "1" '行変更とする
-            .RowHeader.Rows(m_curRow).BackColor = SystemFlags.gcolorChangeRow
+            .RowHeader.Rows(m_curRow).BackColor = FK01.gcolorChangeRow
             m_HenkoFlg = True
         End With
 
@@ -841,14 +841,14 @@ Public Class StockAllocationForm
             If inti <> 0 Then Exit Try
 
             '数値スタイル追加
-            inti = SpdComm.AddNamedStyle_Currency(spdZaiko, C_STYLENAME_SUR, SystemFlags.gKetaSUR_SYOSU_DISP, -9999999, 9999999, True, strMsg,
+            inti = SpdComm.AddNamedStyle_Currency(spdZaiko, C_STYLENAME_SUR, FK01.gKetaSUR_SYOSU_DISP, -9999999, 9999999, True, strMsg,
                                                   True, True, True,
                                                   FarPoint.Win.Spread.CellHorizontalAlignment.Right,
                                                   FarPoint.Win.Spread.CellVerticalAlignment.Center,
                                                   FarPoint.Win.Spread.CellType.LeadingZero.Yes)
             If inti <> 0 Then Exit Try
 
-            inti = SpdComm.AddNamedStyle_Currency(spdZaiko, C_STYLENAME_JUR, SystemFlags.gKetaJUR_SYOSU_DISP, 0, 9999999, True, strMsg,
+            inti = SpdComm.AddNamedStyle_Currency(spdZaiko, C_STYLENAME_JUR, FK01.gKetaJUR_SYOSU_DISP, 0, 9999999, True, strMsg,
                                                   True, True, True,
                                                   FarPoint.Win.Spread.CellHorizontalAlignment.Right,
                                                   FarPoint.Win.Spread.CellVerticalAlignment.Center,
@@ -896,7 +896,7 @@ Public Class StockAllocationForm
     ''' </summary>
     Private Sub FRM_D06_ZAIKO1_KeyDown(sender As Object, e As KeyEventArgs) Handles MyBase.KeyDown
 
-        If ControlDefaults.GetCustomControlIsDroppedDown(Me.ActiveControl) = True Then Exit Sub
+        If CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) = True Then Exit Sub
         If Me.Enabled = False Then Exit Sub
 
         Select Case e.KeyCode
@@ -1061,7 +1061,7 @@ Public Class StockAllocationForm
 
             End If
 
-            If SystemFlags.gunyUSE_SUNPOU_3 = Definitions.genmUnyouInfo.NonUse Then
+            If FK01.gunyUSE_SUNPOU_3 = FKDef.genmKyokaKbn.Nasi Then
                 spdZaiko.ActiveSheet.Columns(enmCol.Sunppou_3).Visible = False
             Else
                 spdZaiko.ActiveSheet.Columns(enmCol.Sunppou_3).Visible = True
@@ -1089,7 +1089,7 @@ Public Class StockAllocationForm
                 Else
                     ' Falls back to the next control in pnlBd. Errors while setting focus are
                     ' ignored, so they cannot hide the result of the load.
-                    FocusHelper.SetFocusToNextControl(Me, pnlBd, True, True, True)
+                    Com09.SetFocusToNextControl(Me, pnlBd, True, True, True)
                 End If
                 ctlFocus = Nothing
             Catch ex As Exception
@@ -1137,7 +1137,7 @@ Public Class StockAllocationForm
                                               objListHikiateInfo.SUNPOU_4,
                                               m_Hijyu, m_Metuke, 0,
                                               m_JurKeiFl,
-                                              Definitions.genmLotFl.Normal, decTaniJur)
+                                              FKDef.genmLotFl.Normal, decTaniJur)
                         '重量計算
                         Call AutoCalc_Jur(m_JurKeiFl, decTaniJur,
                                           objListHikiateInfo.SUNPOU_4,
@@ -1227,8 +1227,8 @@ Public Class StockAllocationForm
                                  ByVal PI_Hijyu As Decimal,
                                  ByVal PI_Metuke As Decimal,
                                  ByVal PI_LotRenban As Integer,
-                                 ByVal PI_JurKeiFl As Definitions.genmJurKeiFl,
-                                 ByVal PI_LotFl As Definitions.genmLotFl,
+                                 ByVal PI_JurKeiFl As FKDef.genmJurKeiFl,
+                                 ByVal PI_LotFl As FKDef.genmLotFl,
                                  ByRef PO_TaniJur As Decimal)
         Dim strMsg As String
         Dim bolErr As Boolean = False
@@ -1249,54 +1249,54 @@ Public Class StockAllocationForm
             objSpcLotInputInfo.Initialize()
 
             'JIS丸めの場合
-            If SystemFlags.gunyMARUME_KEI_HOU = Definitions.genmMarumeKeiHou.Jis Then
+            If FK01.gunyMARUME_KEI_HOU = FKDef.genmMarumeKeiHou.Jis Then
                 Select Case PI_JurKeiFl
-                    Case Definitions.genmJurKeiFl.Kan
+                    Case FKDef.genmJurKeiFl.Kan
                         '計算形状が管：円周率計算・1/1000メートル単位丸め後・3/1000丸め・4/1000丸め 単位重量 = 円周率 * 5/1000丸め比重 * 肉厚 * (外径 - 肉厚)
-                        decHijyu = CDec(RoundingUtil.COM07_MarumeEx(CDec(decHijyu * 3.1416 / 1000), 4, True))
-                        decWork = CDec(RoundingUtil.COM07_MarumeEx(CDec(RoundingUtil.COM07_MarumeEx((decSunpou_1 - decSunpou_2) * decSunpou_2 * decHijyu, 3, True)) * decSunpou_4 / 1000, 3, True))
-                    Case Definitions.genmJurKeiFl.Maru
+                        decHijyu = CDec(Com07.COM07_MarumeEx(CDec(decHijyu * 3.1416 / 1000), 4, True))
+                        decWork = CDec(Com07.COM07_MarumeEx(CDec(Com07.COM07_MarumeEx((decSunpou_1 - decSunpou_2) * decSunpou_2 * decHijyu, 3, True)) * decSunpou_4 / 1000, 3, True))
+                    Case FKDef.genmJurKeiFl.Maru
                         '計算形状が丸：円周率計算・1/1000メートル単位丸め後・3/1000丸め・4/1000丸め 単位重量 = 円周率 * 1/4 * 5/1000丸め比重 * (外径 / 2) * (外径 / 2)
-                        decHijyu = CDec(RoundingUtil.COM07_MarumeEx(CDec(decHijyu * 3.1416 / 1000), 4, True))
+                        decHijyu = CDec(Com07.COM07_MarumeEx(CDec(decHijyu * 3.1416 / 1000), 4, True))
                         ' Squaring (d / 2) already contains the quarter factor. With d = 20 it
                         ' gives 100, which is multiplied by the pi-scaled gravity and then by
                         ' length / 1000.
-                        decWork = CDec(RoundingUtil.COM07_MarumeEx(CDec(RoundingUtil.COM07_MarumeEx((decSunpou_1 / 2) * (decSunpou_1 / 2) * decHijyu, 3, True)) * decSunpou_4 / 1000, 3, True))
-                    Case Definitions.genmJurKeiFl.FlatBar
+                        decWork = CDec(Com07.COM07_MarumeEx(CDec(Com07.COM07_MarumeEx((decSunpou_1 / 2) * (decSunpou_1 / 2) * decHijyu, 3, True)) * decSunpou_4 / 1000, 3, True))
+                    Case FKDef.genmJurKeiFl.FlatBar
                         '計算形状が平角：3/1000丸め・4/1000丸め 単位重量 = 5/1000丸め比重 * 肉厚 * 幅 * 長さ / 1000 / 1000
-                        decWork = CDec(RoundingUtil.COM07_MarumeEx(CDec(RoundingUtil.COM07_MarumeEx(decSunpou_1 * decSunpou_2 * decHijyu / 1000, 3, True)) * decSunpou_4 / 1000, 3, True))
-                    Case Definitions.genmJurKeiFl.Ita
+                        decWork = CDec(Com07.COM07_MarumeEx(CDec(Com07.COM07_MarumeEx(decSunpou_1 * decSunpou_2 * decHijyu / 1000, 3, True)) * decSunpou_4 / 1000, 3, True))
+                    Case FKDef.genmJurKeiFl.Ita
                         '計算形状が板：3/1000丸め・4/1000丸め 単位重量 = (単位メートル重量 = 比重 * 幅 / 1000 / 1000 * 4/1000丸め[寸法1] + 目付） * ヒーリストの長さ
                         '目付は4/1000丸め
-                        Dim decTaniNagasa As Decimal = CDec(RoundingUtil.COM07_MarumeEx(decSunpou_2 * decSunpou_4 / 1000000, 4, True))
+                        Dim decTaniNagasa As Decimal = CDec(Com07.COM07_MarumeEx(decSunpou_2 * decSunpou_4 / 1000000, 4, True))
                         '単位メートル重量は目付を足してから3/1000丸め）
                         Dim decMTaniJyu As Decimal = 0
-                        decMTaniJyu = CDec(RoundingUtil.COM07_MarumeEx(decSunpou_1 * decHijyu, 4, True))
+                        decMTaniJyu = CDec(Com07.COM07_MarumeEx(decSunpou_1 * decHijyu, 4, True))
                         ' PI_Metuke is added after thickness times gravity has been rounded and
                         ' before the final rounding.
                         decMTaniJyu = decMTaniJyu + PI_Metuke
-                        decWork = CDec(RoundingUtil.COM07_MarumeEx(decTaniNagasa * decMTaniJyu, 3, True))
-                    Case Definitions.genmJurKeiFl.Rokkaku
+                        decWork = CDec(Com07.COM07_MarumeEx(decTaniNagasa * decMTaniJyu, 3, True))
+                    Case FKDef.genmJurKeiFl.Rokkaku
                         '計算形状が六角：円周率計算・1/1000メートル単位丸め後・3/1000丸め・4/1000丸め 単位重量 = 円周率 * 幅の2分の1 * 幅の2分の1 * √3  * 比重 * 長さ 
-                        decWork = CDec(RoundingUtil.COM07_MarumeEx(CDec(RoundingUtil.COM07_MarumeEx(CDec((decSunpou_1 / 2) * (decSunpou_1 / 2) * 3.464 * decHijyu / 1000), 3, True)) * decSunpou_4 / 1000, 3, True))
-                    Case Definitions.genmJurKeiFl.Coil
+                        decWork = CDec(Com07.COM07_MarumeEx(CDec(Com07.COM07_MarumeEx(CDec((decSunpou_1 / 2) * (decSunpou_1 / 2) * 3.464 * decHijyu / 1000), 3, True)) * decSunpou_4 / 1000, 3, True))
+                    Case FKDef.genmJurKeiFl.Coil
                         'Lotマスタ登録単位より重量計算
                         '(注文数×単位重量)÷定尺数
-                        If PI_LotFl = Definitions.genmLotFl.LOT And PI_LotRenban <> 0 Then
+                        If PI_LotFl = FKDef.genmLotFl.LOT And PI_LotRenban <> 0 Then
                             If FK13Lot.GetLotInputInfo(PI_LotRenban, objSpcLotInputInfo, strMsg, "") <> 0 Then Exit Try
                             ' Both divisors are checked for zero first. If either is zero, decWork
                             ' stays 0 and the incoming PO_TaniJur is kept.
                             If objSpcLotInputInfo.LOT_INSU <> 0 And
                                    objSpcLotInputInfo.LOT_SUNPOU_2 <> 0 Then
-                                decWork = CDec(RoundingUtil.COM07_MarumeEx((decSunpou_2 * objSpcLotInputInfo.LOT_JUR / objSpcLotInputInfo.LOT_INSU) / objSpcLotInputInfo.LOT_SUNPOU_2, 3, True))
+                                decWork = CDec(Com07.COM07_MarumeEx((decSunpou_2 * objSpcLotInputInfo.LOT_JUR / objSpcLotInputInfo.LOT_INSU) / objSpcLotInputInfo.LOT_SUNPOU_2, 3, True))
 
                             End If
                         End If
                         If decWork = 0 Then decWork = PO_TaniJur
-                    Case Definitions.genmJurKeiFl.JurSur
+                    Case FKDef.genmJurKeiFl.JurSur
                         'デフォルト値セット
                         decWork = PO_TaniJur
-                    Case Definitions.genmJurKeiFl.JurNagasaSur
+                    Case FKDef.genmJurKeiFl.JurNagasaSur
                         'デフォルト値セット
                         decWork = PO_TaniJur
                 End Select
@@ -1329,11 +1329,11 @@ Public Class StockAllocationForm
 
 
     '重量自動計算（在庫引当入力）
-    Private Sub AutoCalc_Jur(ByVal PI_JurKeiFl As Definitions.genmJurKeiFl,
+    Private Sub AutoCalc_Jur(ByVal PI_JurKeiFl As FKDef.genmJurKeiFl,
                              ByVal PI_TaniJur As Decimal,
                              ByVal PI_Sunpou4 As Decimal,
                              ByVal PI_Insu As Decimal,
-                             ByVal PI_JurHsuFl As Definitions.genmJurHsuFl,
+                             ByVal PI_JurHsuFl As FKDef.genmJurHsuFl,
                              ByRef PO_Jur As Decimal)
         Dim strMsg As String
         Dim bolErr As Boolean = False
@@ -1347,48 +1347,48 @@ Public Class StockAllocationForm
             Select Case PI_JurKeiFl
                 ' JurNagasaSur goes through the length step below. Any shape or rounding flag that
                 ' is not listed leaves the weight at 0.
-                Case Definitions.genmJurKeiFl.Kan,
-                         Definitions.genmJurKeiFl.Maru,
-                         Definitions.genmJurKeiFl.Ita,
-                         Definitions.genmJurKeiFl.JurSur,
-                         Definitions.genmJurKeiFl.Rokkaku,
-                         Definitions.genmJurKeiFl.FlatBar,
-                         Definitions.genmJurKeiFl.Coil
+                Case FKDef.genmJurKeiFl.Kan,
+                         FKDef.genmJurKeiFl.Maru,
+                         FKDef.genmJurKeiFl.Ita,
+                         FKDef.genmJurKeiFl.JurSur,
+                         FKDef.genmJurKeiFl.Rokkaku,
+                         FKDef.genmJurKeiFl.FlatBar,
+                         FKDef.genmJurKeiFl.Coil
                     Select Case PI_JurHsuFl
-                        Case Definitions.genmJurHsuFl.MarumeJis
+                        Case FKDef.genmJurHsuFl.MarumeJis
                             '重量計算
-                            decWork = CDec(RoundingUtil.COM07_MarumeEx(PI_TaniJur * PI_Insu, 1, True))
-                        Case Definitions.genmJurHsuFl.MarumeUpDown
+                            decWork = CDec(Com07.COM07_MarumeEx(PI_TaniJur * PI_Insu, 1, True))
+                        Case FKDef.genmJurHsuFl.MarumeUpDown
                             '重量計算
-                            decWork = CDec(RoundingUtil.COM07_RoundDecimal(PI_TaniJur * PI_Insu,
+                            decWork = CDec(Com07.COM07_RoundDecimal(PI_TaniJur * PI_Insu,
                                                                           0,
-                                                                          RoundingUtil.Com07_RoundKbn.UpDown, False))
-                        Case Definitions.genmJurHsuFl.UnyouJis
+                                                                          Com07.Com07_RoundKbn.UpDown, False))
+                        Case FKDef.genmJurHsuFl.UnyouJis
                             '重量計算
-                            decWork = CDec(RoundingUtil.COM07_MarumeEx(PI_TaniJur * PI_Insu, SystemFlags.gKetaJUR_SYOSU_CALC, False))
-                        Case Definitions.genmJurHsuFl.UnyouDown
+                            decWork = CDec(Com07.COM07_MarumeEx(PI_TaniJur * PI_Insu, FK01.gKetaJUR_SYOSU_CALC, False))
+                        Case FKDef.genmJurHsuFl.UnyouDown
                             '重量計算
-                            decWork = CDec(RoundingUtil.COM07_RoundDecimal(PI_TaniJur * PI_Insu,
-                                                                          SystemFlags.gKetaJUR_SYOSU_CALC,
-                                                                          RoundingUtil.Com07_RoundKbn.Down, False))
+                            decWork = CDec(Com07.COM07_RoundDecimal(PI_TaniJur * PI_Insu,
+                                                                          FK01.gKetaJUR_SYOSU_CALC,
+                                                                          Com07.Com07_RoundKbn.Down, False))
                     End Select
-                Case Definitions.genmJurKeiFl.JurNagasaSur
+                Case FKDef.genmJurKeiFl.JurNagasaSur
                     '単位長計算
-                    decTaniNagasa = CDec(RoundingUtil.COM07_MarumeEx(PI_TaniJur * PI_Sunpou4 / 1000, 3, True))
+                    decTaniNagasa = CDec(Com07.COM07_MarumeEx(PI_TaniJur * PI_Sunpou4 / 1000, 3, True))
                     '重量計算
                     Select Case PI_JurHsuFl
-                        Case Definitions.genmJurHsuFl.MarumeJis
-                            decWork = CDec(RoundingUtil.COM07_MarumeEx(decTaniNagasa * PI_Insu, 1, True))
-                        Case Definitions.genmJurHsuFl.MarumeUpDown
-                            decWork = CDec(RoundingUtil.COM07_RoundDecimal(decTaniNagasa * PI_Insu,
+                        Case FKDef.genmJurHsuFl.MarumeJis
+                            decWork = CDec(Com07.COM07_MarumeEx(decTaniNagasa * PI_Insu, 1, True))
+                        Case FKDef.genmJurHsuFl.MarumeUpDown
+                            decWork = CDec(Com07.COM07_RoundDecimal(decTaniNagasa * PI_Insu,
                                                                           0,
-                                                                          RoundingUtil.Com07_RoundKbn.UpDown, False))
-                        Case Definitions.genmJurHsuFl.UnyouJis
-                            decWork = CDec(RoundingUtil.COM07_MarumeEx(decTaniNagasa * PI_Insu, SystemFlags.gKetaJUR_SYOSU_CALC, False))
-                        Case Definitions.genmJurHsuFl.UnyouDown
-                            decWork = CDec(RoundingUtil.COM07_RoundDecimal(decTaniNagasa * PI_Insu,
-                                                                          SystemFlags.gKetaJUR_SYOSU_CALC,
-                                                                          RoundingUtil.Com07_RoundKbn.Down, False))
+                                                                          Com07.Com07_RoundKbn.UpDown, False))
+                        Case FKDef.genmJurHsuFl.UnyouJis
+                            decWork = CDec(Com07.COM07_MarumeEx(decTaniNagasa * PI_Insu, FK01.gKetaJUR_SYOSU_CALC, False))
+                        Case FKDef.genmJurHsuFl.UnyouDown
+                            decWork = CDec(Com07.COM07_RoundDecimal(decTaniNagasa * PI_Insu,
+                                                                          FK01.gKetaJUR_SYOSU_CALC,
+                                                                          Com07.Com07_RoundKbn.Down, False))
                     End Select
             End Select
 
@@ -1431,7 +1431,7 @@ Public Class StockAllocationForm
         ' The form name is "FRM_D06_ZAIKO", which contains no "001". Replace therefore returns it
         ' unchanged, and the position keys read with Me.Name come from the same section that the
         ' Closing handler writes.
-        If IniFileHelper.Com05_IniGet(SystemFlags.gstrMyPgIniFullPath, Me.Name.Replace("001", "ZAIKO"), "WindowState", strSize) = 0 AndAlso IsNumeric(strSize) Then
+        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name.Replace("001", "ZAIKO"), "WindowState", strSize) = 0 AndAlso IsNumeric(strSize) Then
             Select Case CInt(strSize)
                 ' The saved position and size are restored only for a normal window. The minimized
                 ' and maximized states skip them.
@@ -1440,16 +1440,16 @@ Public Class StockAllocationForm
                 Case FormWindowState.Maximized
                     Me.WindowState = FormWindowState.Maximized
                 Case Else
-                    If IniFileHelper.Com05_IniGet(SystemFlags.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strSize) = 0 AndAlso IsNumeric(strSize) Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strSize) = 0 AndAlso IsNumeric(strSize) Then
                         Me.Left = CInt(strSize)
                     End If
-                    If IniFileHelper.Com05_IniGet(SystemFlags.gstrMyPgIniFullPath, Me.Name, "GamenTop", strSize) = 0 AndAlso IsNumeric(strSize) Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strSize) = 0 AndAlso IsNumeric(strSize) Then
                         Me.Top = CInt(strSize)
                     End If
-                    If IniFileHelper.Com05_IniGet(SystemFlags.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strSize) = 0 AndAlso IsNumeric(strSize) Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strSize) = 0 AndAlso IsNumeric(strSize) Then
                         Me.Width = CInt(strSize)
                     End If
-                    If IniFileHelper.Com05_IniGet(SystemFlags.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strSize) = 0 AndAlso IsNumeric(strSize) Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strSize) = 0 AndAlso IsNumeric(strSize) Then
                         Me.Height = CInt(strSize)
                     End If
             End Select
@@ -1462,11 +1462,11 @@ Public Class StockAllocationForm
     ''' </summary>
     Private Sub FRM_D06_ZAIKO_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
 
-        IniFileHelper.Com05_IniSet(SystemFlags.gstrMyPgIniFullPath, Me.Name.Replace("001", "ZAIKO"), "WindowState", CStr(Me.WindowState))
-        IniFileHelper.Com05_IniSet(SystemFlags.gstrMyPgIniFullPath, Me.Name.Replace("001", "ZAIKO"), "GamenLeft", CStr(Me.Left))
-        IniFileHelper.Com05_IniSet(SystemFlags.gstrMyPgIniFullPath, Me.Name.Replace("001", "ZAIKO"), "GamenTop", CStr(Me.Top))
-        IniFileHelper.Com05_IniSet(SystemFlags.gstrMyPgIniFullPath, Me.Name.Replace("001", "ZAIKO"), "GamenWidth", CStr(Me.Width))
-        IniFileHelper.Com05_IniSet(SystemFlags.gstrMyPgIniFullPath, Me.Name.Replace("001", "ZAIKO"), "GamenHeight", CStr(Me.Height))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name.Replace("001", "ZAIKO"), "WindowState", CStr(Me.WindowState))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name.Replace("001", "ZAIKO"), "GamenLeft", CStr(Me.Left))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name.Replace("001", "ZAIKO"), "GamenTop", CStr(Me.Top))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name.Replace("001", "ZAIKO"), "GamenWidth", CStr(Me.Width))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name.Replace("001", "ZAIKO"), "GamenHeight", CStr(Me.Height))
 
     End Sub
 End Class

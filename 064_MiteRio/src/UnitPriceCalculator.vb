@@ -110,7 +110,7 @@ Public Module UnitPriceCalculator
 
         Public TKA_KAKE_RATE As Integer
 
-        Public KNG_HSU_FL As Definitions.genmKngHsuFl
+        Public KNG_HSU_FL As FKDef.genmKngHsuFl
 
 
         Public Rows() As gtypFK08RowInfo
@@ -125,7 +125,7 @@ Public Module UnitPriceCalculator
 
         Public TokKakeRate As Boolean
 
-        Public CutKbn As Definitions.genmCutTnkKbn
+        Public CutKbn As FKDef.genmCutTnkKbn
 
 
         ''' <summary>
@@ -133,7 +133,7 @@ Public Module UnitPriceCalculator
         ''' once their master row is found. TankaKbn "K" titles the quantity rows by weight, any
         ''' other value by count.
         ''' </summary>
-        Public Sub InitializeForUri(PI_TankaKbn As String, PI_CutKbn As Definitions.genmCutTnkKbn)
+        Public Sub InitializeForUri(PI_TankaKbn As String, PI_CutKbn As FKDef.genmCutTnkKbn)
 
             TnkType = FK08TnkType.Uri
 
@@ -149,7 +149,7 @@ Public Module UnitPriceCalculator
             ' right after.
             TKA_KAKE_RATE = 100
 
-            KNG_HSU_FL = Definitions.genmKngHsuFl.Down
+            KNG_HSU_FL = FKDef.genmKngHsuFl.Down
 
             CutKbn = PI_CutKbn
 
@@ -272,15 +272,15 @@ Public Module UnitPriceCalculator
                 ' A CutKbn outside these three leaves the title unset.
                 Select Case PI_CutKbn
 
-                    Case Definitions.genmCutTnkKbn.None
+                    Case FKDef.genmCutTnkKbn.None
 
                         .Title = "鋼種形状別単価(商品単価のみ)"
 
-                    Case Definitions.genmCutTnkKbn.CutOnly
+                    Case FKDef.genmCutTnkKbn.CutOnly
 
                         .Title = "鋼種形状別単価(切断単価のみ)"
 
-                    Case Definitions.genmCutTnkKbn.CutPlus
+                    Case FKDef.genmCutTnkKbn.CutPlus
 
                         .Title = "鋼種形状別単価(切断単価込み)"
 
@@ -320,7 +320,7 @@ Public Module UnitPriceCalculator
 
             TKA_KAKE_RATE = 100
 
-            KNG_HSU_FL = Definitions.genmKngHsuFl.Down
+            KNG_HSU_FL = FKDef.genmKngHsuFl.Down
 
             ReDim Rows(rowIdSir.RowCnt - 1)
 
@@ -424,17 +424,17 @@ Public Module UnitPriceCalculator
 
         Dim TOKSK_RANK_CD As String
 
-        Dim TKA_SYURUI As Definitions.genmTokskTkaSyurui
+        Dim TKA_SYURUI As FKDef.genmTokskTkaSyurui
 
         Dim TKA_KAKE_RATE As Integer
 
         Dim ZeiType As FK08ZeiType
 
-        Dim TAX_HSU_FL As Definitions.genmTaxHsuFl
+        Dim TAX_HSU_FL As FKDef.genmTaxHsuFl
 
-        Dim KNG_HSU_FL As Definitions.genmKngHsuFl
+        Dim KNG_HSU_FL As FKDef.genmKngHsuFl
 
-        Dim TOKHIN_TANKA_KBN As Definitions.genmTokhinTankaKbn
+        Dim TOKHIN_TANKA_KBN As FKDef.genmTokhinTankaKbn
 
         Dim USE_LASTTANKA As Boolean
 
@@ -446,17 +446,17 @@ Public Module UnitPriceCalculator
 
             TOKSK_RANK_CD = ""
 
-            TKA_SYURUI = Definitions.genmTokskTkaSyurui.HyojunUri
+            TKA_SYURUI = FKDef.genmTokskTkaSyurui.HyojunUri
 
             TKA_KAKE_RATE = 100
 
             ZeiType = FK08ZeiType.Nuki
 
-            TAX_HSU_FL = Definitions.genmTaxHsuFl.Down
+            TAX_HSU_FL = FKDef.genmTaxHsuFl.Down
 
-            KNG_HSU_FL = Definitions.genmKngHsuFl.Down
+            KNG_HSU_FL = FKDef.genmKngHsuFl.Down
 
-            TOKHIN_TANKA_KBN = Definitions.genmTokhinTankaKbn.TokHin
+            TOKHIN_TANKA_KBN = FKDef.genmTokhinTankaKbn.TokHin
 
             USE_LASTTANKA = True
 
@@ -471,17 +471,17 @@ Public Module UnitPriceCalculator
 
         Dim SIRSK_CD As String
 
-        Dim TKA_SYURUI As Definitions.genmSirskTkaSyurui
+        Dim TKA_SYURUI As FKDef.genmSirskTkaSyurui
 
         Dim TKA_KAKE_RATE As Integer
 
         Dim ZeiType As FK08ZeiType
 
-        Dim TAX_HSU_FL As Definitions.genmTaxHsuFl
+        Dim TAX_HSU_FL As FKDef.genmTaxHsuFl
 
-        Dim KNG_HSU_FL As Definitions.genmKngHsuFl
+        Dim KNG_HSU_FL As FKDef.genmKngHsuFl
 
-        Dim SIRHIN_TANKA_KBN As Definitions.genmSirhinTankaKbn
+        Dim SIRHIN_TANKA_KBN As FKDef.genmSirhinTankaKbn
 
         Dim USE_LASTTANKA As Boolean
 
@@ -489,17 +489,17 @@ Public Module UnitPriceCalculator
 
             SIRSK_CD = ""
 
-            TKA_SYURUI = Definitions.genmSirskTkaSyurui.HyojunUri
+            TKA_SYURUI = FKDef.genmSirskTkaSyurui.HyojunUri
 
             TKA_KAKE_RATE = 100
 
             ZeiType = FK08ZeiType.Nuki
 
-            TAX_HSU_FL = Definitions.genmTaxHsuFl.Down
+            TAX_HSU_FL = FKDef.genmTaxHsuFl.Down
 
-            KNG_HSU_FL = Definitions.genmKngHsuFl.Down
+            KNG_HSU_FL = FKDef.genmKngHsuFl.Down
 
-            SIRHIN_TANKA_KBN = Definitions.genmSirhinTankaKbn.SirHin
+            SIRHIN_TANKA_KBN = FKDef.genmSirhinTankaKbn.SirHin
 
             USE_LASTTANKA = True
 
@@ -679,8 +679,8 @@ Public Module UnitPriceCalculator
     Public Function GetUriTnk(PI_UriTnkArg As gtypFK08UriTnkArg, PI_NounyuCd As String, PI_HinCd As String,
                             PI_Sunpou1 As Decimal, PI_Sunpou2 As Decimal, PI_Sunpou4 As Decimal, PI_TankaKbn As String, PI_KousyuCd As String, PI_KeijouCd As String,
                             PI_DenYmd As String, PI_UriSur As Decimal, PI_UriJur As Decimal,
-                            PI_CutKbn As Definitions.genmCutTnkKbn, ByRef PO_UriTnk As Decimal, ByRef PO_SourceTable As FK08GetUriTnk_SorceTable,
-                            Optional PI_KakerituYouhi As Definitions.genmKakerituYouhi = Definitions.genmKakerituYouhi.Need) As Integer
+                            PI_CutKbn As FKDef.genmCutTnkKbn, ByRef PO_UriTnk As Decimal, ByRef PO_SourceTable As FK08GetUriTnk_SorceTable,
+                            Optional PI_KakerituYouhi As FKDef.genmKakerituYouhi = FKDef.genmKakerituYouhi.Need) As Integer
 
         ' Looks up the sales price in a fixed order and stops at the first source that yields one.
         ' The order is: quantity price for the delivery point (M56), the same with a blank
@@ -721,7 +721,7 @@ Public Module UnitPriceCalculator
 
             If IsNothing(PI_KakerituYouhi) = True Then
 
-                LW_FK02_FL = ItemSearch.FK02_Search_Hin(PI_HinCd, False, ItemSearch.UsageFlag.SiyoAll, "", "", "", 0, 0, 0, 0, 0, 0, 0)
+                LW_FK02_FL = FK02.FK02_Search_Hin(PI_HinCd, False, FK02.FK02Siyokbn.SiyoAll, "", "", "", 0, 0, 0, 0, 0, 0, 0)
 
                 If LW_FK02_FL = 0 Then
 
@@ -731,7 +731,7 @@ Public Module UnitPriceCalculator
 
                 LW_isUseKakeRate = True
 
-            ElseIf PI_KakerituYouhi = Definitions.genmKakerituYouhi.NotNeed Then
+            ElseIf PI_KakerituYouhi = FKDef.genmKakerituYouhi.NotNeed Then
 
                 ' NotNeed keeps the rate at 100, so the caller's rate is ignored. The default,
                 ' Need, applies PI_UriTnkArg.TKA_KAKE_RATE.
@@ -753,7 +753,7 @@ Public Module UnitPriceCalculator
             If PI_UriTnkArg.USE_LASTTANKA Then
 
                 '得意先納入先商品数量別単価ﾏｽﾀから単価読込み
-                If PI_UriTnkArg.TOKHIN_TANKA_KBN >= Definitions.genmTokhinTankaKbn.TokHin_Sur_Jur Then
+                If PI_UriTnkArg.TOKHIN_TANKA_KBN >= FKDef.genmTokhinTankaKbn.TokHin_Sur_Jur Then
 
                     '納入先が入力されていればYES
 
@@ -816,7 +816,7 @@ Public Module UnitPriceCalculator
                 End If
 
                 '数量別単価で読めなかった場合得意先商品別単価ﾏｽﾀから読込み
-                If PI_UriTnkArg.TOKHIN_TANKA_KBN >= Definitions.genmTokhinTankaKbn.TokHin And LW_TokHinTnkSet = False Then
+                If PI_UriTnkArg.TOKHIN_TANKA_KBN >= FKDef.genmTokhinTankaKbn.TokHin And LW_TokHinTnkSet = False Then
 
                     LW_ret = Read_M54_TOKSK_HIN_TNK(PI_UriTnkArg.TOKSK_CD, PI_HinCd, PI_TankaKbn, LW_mstTokhin, LW_ErrMsg)
 
@@ -870,7 +870,7 @@ Public Module UnitPriceCalculator
             Else
 
                 '得意先納入先商品数量別単価ﾏｽﾀから単価読込み
-                If PI_UriTnkArg.TOKHIN_TANKA_KBN >= Definitions.genmTokhinTankaKbn.TokHin_Sur_Jur Then
+                If PI_UriTnkArg.TOKHIN_TANKA_KBN >= FKDef.genmTokhinTankaKbn.TokHin_Sur_Jur Then
 
                     '納入先が入力されていればYES
 
@@ -927,7 +927,7 @@ Public Module UnitPriceCalculator
                 End If
 
                 '数量別単価で読めなかった場合得意先商品別単価ﾏｽﾀから読込み
-                If PI_UriTnkArg.TOKHIN_TANKA_KBN >= Definitions.genmTokhinTankaKbn.TokHin And LW_TokHinTnkSet = False Then
+                If PI_UriTnkArg.TOKHIN_TANKA_KBN >= FKDef.genmTokhinTankaKbn.TokHin And LW_TokHinTnkSet = False Then
 
                     LW_ret = Read_M54_TOKSK_HIN_TNK(PI_UriTnkArg.TOKSK_CD, PI_HinCd, PI_TankaKbn, LW_mstTokhin, LW_ErrMsg)
 
@@ -984,15 +984,15 @@ Public Module UnitPriceCalculator
                     ' 530 under CutPlus and 30 under CutOnly.
                     Select Case PI_CutKbn
 
-                        Case Definitions.genmCutTnkKbn.None
+                        Case FKDef.genmCutTnkKbn.None
 
                             'cuttnkkbn=0の場合何もしない
 
-                        Case Definitions.genmCutTnkKbn.CutPlus
+                        Case FKDef.genmCutTnkKbn.CutPlus
 
                             LW_AtoDecimal = LW_AtoDecimal + LW_CutTanka
 
-                        Case Definitions.genmCutTnkKbn.CutOnly
+                        Case FKDef.genmCutTnkKbn.CutOnly
 
                             LW_AtoDecimal = LW_CutTanka
 
@@ -1044,7 +1044,7 @@ Public Module UnitPriceCalculator
 
                 ' The product master is searched again only if it was not already searched at the
                 ' top. The price fields below are read from gusrFK02_Hin after that search.
-                If LW_isUseKakeRate = False Then LW_FK02_FL = ItemSearch.FK02_Search_Hin(PI_HinCd, False, ItemSearch.UsageFlag.SiyoAll, "", "", "", 0, 0, 0, 0, 0, 0, 0)
+                If LW_isUseKakeRate = False Then LW_FK02_FL = FK02.FK02_Search_Hin(PI_HinCd, False, FK02.FK02Siyokbn.SiyoAll, "", "", "", 0, 0, 0, 0, 0, 0, 0)
 
                 If LW_FK02_FL = 0 Then
 
@@ -1055,7 +1055,7 @@ Public Module UnitPriceCalculator
                             'キロ単価の場合 商品ﾏｽﾀの重量単価を読込み
                             Select Case PI_UriTnkArg.TKA_SYURUI
 
-                                Case Definitions.genmTokskTkaSyurui.HyojunUri
+                                Case FKDef.genmTokskTkaSyurui.HyojunUri
 
                                     ' Before the product's price-change date, the _BF prices
                                     ' apply. Dates are compared as strings, so PI_DenYmd and
@@ -1074,7 +1074,7 @@ Public Module UnitPriceCalculator
 
                                     End If
 
-                                Case Definitions.genmTokskTkaSyurui.UriTka1
+                                Case FKDef.genmTokskTkaSyurui.UriTka1
 
                                     If gusrFK02_Hin.CHG_TNK_YMD <> "" And PI_DenYmd < gusrFK02_Hin.CHG_TNK_YMD Then
 
@@ -1086,7 +1086,7 @@ Public Module UnitPriceCalculator
 
                                     End If
 
-                                Case Definitions.genmTokskTkaSyurui.UriTka2
+                                Case FKDef.genmTokskTkaSyurui.UriTka2
 
                                     If gusrFK02_Hin.CHG_TNK_YMD <> "" And PI_DenYmd < gusrFK02_Hin.CHG_TNK_YMD Then
 
@@ -1098,7 +1098,7 @@ Public Module UnitPriceCalculator
 
                                     End If
 
-                                Case Definitions.genmTokskTkaSyurui.UriTka3
+                                Case FKDef.genmTokskTkaSyurui.UriTka3
 
                                     If gusrFK02_Hin.CHG_TNK_YMD <> "" And PI_DenYmd < gusrFK02_Hin.CHG_TNK_YMD Then
 
@@ -1110,7 +1110,7 @@ Public Module UnitPriceCalculator
 
                                     End If
 
-                                Case Definitions.genmTokskTkaSyurui.UriTka4
+                                Case FKDef.genmTokskTkaSyurui.UriTka4
 
                                     If gusrFK02_Hin.CHG_TNK_YMD <> "" And PI_DenYmd < gusrFK02_Hin.CHG_TNK_YMD Then
 
@@ -1122,7 +1122,7 @@ Public Module UnitPriceCalculator
 
                                     End If
 
-                                Case Definitions.genmTokskTkaSyurui.SaisyuUriTka
+                                Case FKDef.genmTokskTkaSyurui.SaisyuUriTka
 
                                     ' The last price is taken as it stands, without the rate. The
                                     ' standard price with the rate is the fallback when the last
@@ -1149,7 +1149,7 @@ Public Module UnitPriceCalculator
 
                             Select Case PI_UriTnkArg.TKA_SYURUI
 
-                                Case Definitions.genmTokskTkaSyurui.HyojunUri
+                                Case FKDef.genmTokskTkaSyurui.HyojunUri
 
                                     If gusrFK02_Hin.CHG_TNK_YMD <> "" And PI_DenYmd < gusrFK02_Hin.CHG_TNK_YMD Then
 
@@ -1161,7 +1161,7 @@ Public Module UnitPriceCalculator
 
                                     End If
 
-                                Case Definitions.genmTokskTkaSyurui.UriTka1
+                                Case FKDef.genmTokskTkaSyurui.UriTka1
 
                                     If gusrFK02_Hin.CHG_TNK_YMD <> "" And PI_DenYmd < gusrFK02_Hin.CHG_TNK_YMD Then
 
@@ -1173,7 +1173,7 @@ Public Module UnitPriceCalculator
 
                                     End If
 
-                                Case Definitions.genmTokskTkaSyurui.UriTka2
+                                Case FKDef.genmTokskTkaSyurui.UriTka2
 
                                     If gusrFK02_Hin.CHG_TNK_YMD <> "" And PI_DenYmd < gusrFK02_Hin.CHG_TNK_YMD Then
 
@@ -1185,7 +1185,7 @@ Public Module UnitPriceCalculator
 
                                     End If
 
-                                Case Definitions.genmTokskTkaSyurui.UriTka3
+                                Case FKDef.genmTokskTkaSyurui.UriTka3
 
                                     If gusrFK02_Hin.CHG_TNK_YMD <> "" And PI_DenYmd < gusrFK02_Hin.CHG_TNK_YMD Then
 
@@ -1197,7 +1197,7 @@ Public Module UnitPriceCalculator
 
                                     End If
 
-                                Case Definitions.genmTokskTkaSyurui.UriTka4
+                                Case FKDef.genmTokskTkaSyurui.UriTka4
 
                                     If gusrFK02_Hin.CHG_TNK_YMD <> "" And PI_DenYmd < gusrFK02_Hin.CHG_TNK_YMD Then
 
@@ -1209,7 +1209,7 @@ Public Module UnitPriceCalculator
 
                                     End If
 
-                                Case Definitions.genmTokskTkaSyurui.SaisyuUriTka
+                                Case FKDef.genmTokskTkaSyurui.SaisyuUriTka
 
                                     If gusrFK02_Hin.SUR_ENDU_TNK_NUKI <> 0 Then
 
@@ -1243,7 +1243,7 @@ Public Module UnitPriceCalculator
             End If
 
             '単価の端数処理
-            LW_AtoDecimal = COM07_RoundDecimal(LW_AtoDecimal, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, RoundingUtil.Com07_RoundKbn), False)
+            LW_AtoDecimal = COM07_RoundDecimal(LW_AtoDecimal, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, Com07.Com07_RoundKbn), False)
 
             ' The price was rounded above to gKetaTANKA_SYOSU_DISP digits. KNG_HSU_FL is cast to
             ' Com07_RoundKbn, so the two enums must keep matching values.
@@ -1303,7 +1303,7 @@ Proc_Exit:
                                   PI_NounyuCd As String, PI_HinCd As String,
                                   PI_Sunpou1 As Decimal, PI_Sunpou2 As Decimal, PI_Sunpou4 As Decimal,
                                   PI_Kousyu As String, PI_Keijou As String,
-                                  PI_TankaKbn As String, PI_CutKbn As Definitions.genmCutTnkKbn,
+                                  PI_TankaKbn As String, PI_CutKbn As FKDef.genmCutTnkKbn,
                                   PI_UriSur As Decimal, PI_UriJur As Decimal,
                                   PI_Zeirit As Decimal, ByRef PO_UriTnk As Decimal) As Integer
 
@@ -1341,7 +1341,7 @@ Proc_Exit:
 
             End With
 
-            LW_FK02_FL = ItemSearch.FK02_Search_Hin(PI_HinCd, False, ItemSearch.UsageFlag.SiyoAll, "", "", "", 0, 0, 0, 0, 0, 0, 0)
+            LW_FK02_FL = FK02.FK02_Search_Hin(PI_HinCd, False, FK02.FK02Siyokbn.SiyoAll, "", "", "", 0, 0, 0, 0, 0, 0, 0)
 
             If LW_FK02_FL = 0 Then
 
@@ -1361,7 +1361,7 @@ Proc_Exit:
 
                             .Kin = gusrFK02_Hin.JUR_URI_TNK1_NUKI
 
-                            .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, RoundingUtil.Com07_RoundKbn), False)
+                            .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, Com07.Com07_RoundKbn), False)
                             .IsUseKakeRate = LW_KakeRateSet
                             .CanSelect = True
 
@@ -1371,7 +1371,7 @@ Proc_Exit:
 
                             .Kin = gusrFK02_Hin.JUR_URI_TNK2_NUKI
 
-                            .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, RoundingUtil.Com07_RoundKbn), False)
+                            .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, Com07.Com07_RoundKbn), False)
                             .IsUseKakeRate = LW_KakeRateSet
                             .CanSelect = True
 
@@ -1381,7 +1381,7 @@ Proc_Exit:
 
                             .Kin = gusrFK02_Hin.JUR_URI_TNK3_NUKI
 
-                            .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, RoundingUtil.Com07_RoundKbn), False)
+                            .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, Com07.Com07_RoundKbn), False)
                             .IsUseKakeRate = LW_KakeRateSet
                             .CanSelect = True
 
@@ -1391,7 +1391,7 @@ Proc_Exit:
 
                             .Kin = gusrFK02_Hin.JUR_URI_TNK4_NUKI
 
-                            .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, RoundingUtil.Com07_RoundKbn), False)
+                            .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, Com07.Com07_RoundKbn), False)
                             .IsUseKakeRate = LW_KakeRateSet
                             .CanSelect = True
 
@@ -1401,7 +1401,7 @@ Proc_Exit:
 
                             .Kin = gusrFK02_Hin.JUR_HGEN_TNK_NUKI
 
-                            .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, RoundingUtil.Com07_RoundKbn), False)
+                            .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, Com07.Com07_RoundKbn), False)
                             .IsUseKakeRate = LW_KakeRateSet
                             .CanSelect = True
 
@@ -1411,7 +1411,7 @@ Proc_Exit:
 
                             .TrkTnk.Kin = gusrFK02_Hin.JUR_HURI_TNK_NUKI
 
-                            .TrkTnk.Kin = COM07_RoundDecimal(.TrkTnk.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, RoundingUtil.Com07_RoundKbn), False)
+                            .TrkTnk.Kin = COM07_RoundDecimal(.TrkTnk.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, Com07.Com07_RoundKbn), False)
                             .TrkTnk.IsUseKakeRate = LW_KakeRateSet
                             .TrkTnk.CanSelect = True
 
@@ -1420,7 +1420,7 @@ Proc_Exit:
                             ' non-zero last price.
                             .EndTnk.CanSelect = .EndTnk.Kin <> 0
 
-                            .EndDay = ToYMDFormat(gusrFK02_Hin.JUR_ENDU_DAY, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD)
+                            .EndDay = ToYMDFormat(gusrFK02_Hin.JUR_ENDU_DAY, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
 
                         End With
 
@@ -1429,32 +1429,32 @@ Proc_Exit:
                         ' wins.
                         Select Case PI_UriTnkArg.TKA_SYURUI
 
-                            Case Definitions.genmTokskTkaSyurui.HyojunUri
+                            Case FKDef.genmTokskTkaSyurui.HyojunUri
 
                                 m_FK08Info.InitRowIdx = rowIdUri.HURI_TNK
                                 m_FK08Info.InitColIdx = FK08ColIdx.TrkTnk
 
-                            Case Definitions.genmTokskTkaSyurui.UriTka1
+                            Case FKDef.genmTokskTkaSyurui.UriTka1
 
                                 m_FK08Info.InitRowIdx = rowIdUri.URI_TNK1
                                 m_FK08Info.InitColIdx = FK08ColIdx.TrkTnk
 
-                            Case Definitions.genmTokskTkaSyurui.UriTka2
+                            Case FKDef.genmTokskTkaSyurui.UriTka2
 
                                 m_FK08Info.InitRowIdx = rowIdUri.URI_TNK2
                                 m_FK08Info.InitColIdx = FK08ColIdx.TrkTnk
 
-                            Case Definitions.genmTokskTkaSyurui.UriTka3
+                            Case FKDef.genmTokskTkaSyurui.UriTka3
 
                                 m_FK08Info.InitRowIdx = rowIdUri.URI_TNK3
                                 m_FK08Info.InitColIdx = FK08ColIdx.TrkTnk
 
-                            Case Definitions.genmTokskTkaSyurui.UriTka4
+                            Case FKDef.genmTokskTkaSyurui.UriTka4
 
                                 m_FK08Info.InitRowIdx = rowIdUri.URI_TNK4
                                 m_FK08Info.InitColIdx = FK08ColIdx.TrkTnk
 
-                            Case Definitions.genmTokskTkaSyurui.SaisyuUriTka
+                            Case FKDef.genmTokskTkaSyurui.SaisyuUriTka
 
                                 m_FK08Info.InitRowIdx = rowIdUri.HURI_TNK
 
@@ -1477,7 +1477,7 @@ Proc_Exit:
 
                             .Kin = gusrFK02_Hin.SUR_URI_TNK1_NUKI
 
-                            .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, RoundingUtil.Com07_RoundKbn), False)
+                            .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, Com07.Com07_RoundKbn), False)
                             .IsUseKakeRate = LW_KakeRateSet
                             .CanSelect = True
 
@@ -1487,7 +1487,7 @@ Proc_Exit:
 
                             .Kin = gusrFK02_Hin.SUR_URI_TNK2_NUKI
 
-                            .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, RoundingUtil.Com07_RoundKbn), False)
+                            .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, Com07.Com07_RoundKbn), False)
                             .IsUseKakeRate = LW_KakeRateSet
                             .CanSelect = True
 
@@ -1497,7 +1497,7 @@ Proc_Exit:
 
                             .Kin = gusrFK02_Hin.SUR_URI_TNK3_NUKI
 
-                            .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, RoundingUtil.Com07_RoundKbn), False)
+                            .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, Com07.Com07_RoundKbn), False)
                             .IsUseKakeRate = LW_KakeRateSet
                             .CanSelect = True
 
@@ -1507,7 +1507,7 @@ Proc_Exit:
 
                             .Kin = gusrFK02_Hin.SUR_URI_TNK4_NUKI
 
-                            .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, RoundingUtil.Com07_RoundKbn), False)
+                            .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, Com07.Com07_RoundKbn), False)
                             .IsUseKakeRate = LW_KakeRateSet
                             .CanSelect = True
 
@@ -1517,7 +1517,7 @@ Proc_Exit:
 
                             .Kin = gusrFK02_Hin.SUR_HGEN_TNK_NUKI
 
-                            .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, RoundingUtil.Com07_RoundKbn), False)
+                            .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, Com07.Com07_RoundKbn), False)
                             .IsUseKakeRate = LW_KakeRateSet
                             .CanSelect = True
 
@@ -1527,45 +1527,45 @@ Proc_Exit:
 
                             .TrkTnk.Kin = gusrFK02_Hin.SUR_HURI_TNK_NUKI
 
-                            .TrkTnk.Kin = COM07_RoundDecimal(.TrkTnk.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, RoundingUtil.Com07_RoundKbn), False)
+                            .TrkTnk.Kin = COM07_RoundDecimal(.TrkTnk.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, Com07.Com07_RoundKbn), False)
                             .TrkTnk.IsUseKakeRate = LW_KakeRateSet
                             .TrkTnk.CanSelect = True
 
                             .EndTnk.Kin = gusrFK02_Hin.SUR_ENDU_TNK_NUKI
                             .EndTnk.CanSelect = .EndTnk.Kin <> 0
 
-                            .EndDay = ToYMDFormat(gusrFK02_Hin.SUR_ENDU_DAY, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD)
+                            .EndDay = ToYMDFormat(gusrFK02_Hin.SUR_ENDU_DAY, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
 
                         End With
 
                         Select Case PI_UriTnkArg.TKA_SYURUI
 
-                            Case Definitions.genmTokskTkaSyurui.HyojunUri
+                            Case FKDef.genmTokskTkaSyurui.HyojunUri
 
                                 m_FK08Info.InitRowIdx = rowIdUri.HURI_TNK
                                 m_FK08Info.InitColIdx = FK08ColIdx.TrkTnk
 
-                            Case Definitions.genmTokskTkaSyurui.UriTka1
+                            Case FKDef.genmTokskTkaSyurui.UriTka1
 
                                 m_FK08Info.InitRowIdx = rowIdUri.URI_TNK1
                                 m_FK08Info.InitColIdx = FK08ColIdx.TrkTnk
 
-                            Case Definitions.genmTokskTkaSyurui.UriTka2
+                            Case FKDef.genmTokskTkaSyurui.UriTka2
 
                                 m_FK08Info.InitRowIdx = rowIdUri.URI_TNK2
                                 m_FK08Info.InitColIdx = FK08ColIdx.TrkTnk
 
-                            Case Definitions.genmTokskTkaSyurui.UriTka3
+                            Case FKDef.genmTokskTkaSyurui.UriTka3
 
                                 m_FK08Info.InitRowIdx = rowIdUri.URI_TNK3
                                 m_FK08Info.InitColIdx = FK08ColIdx.TrkTnk
 
-                            Case Definitions.genmTokskTkaSyurui.UriTka4
+                            Case FKDef.genmTokskTkaSyurui.UriTka4
 
                                 m_FK08Info.InitRowIdx = rowIdUri.URI_TNK4
                                 m_FK08Info.InitColIdx = FK08ColIdx.TrkTnk
 
-                            Case Definitions.genmTokskTkaSyurui.SaisyuUriTka
+                            Case FKDef.genmTokskTkaSyurui.SaisyuUriTka
 
                                 m_FK08Info.InitRowIdx = rowIdUri.HURI_TNK
 
@@ -1601,7 +1601,7 @@ Proc_Exit:
             If PI_UriTnkArg.USE_LASTTANKA Then
 
                 '得意先商品別単価ﾏｽﾀから単価読込み
-                If PI_UriTnkArg.TOKHIN_TANKA_KBN >= Definitions.genmTokhinTankaKbn.TokHin Then
+                If PI_UriTnkArg.TOKHIN_TANKA_KBN >= FKDef.genmTokhinTankaKbn.TokHin Then
 
                     ' Reader codes reuse LW_FK02_FL. A code of 15 again means no row and leaves
                     ' the row hidden.
@@ -1621,7 +1621,7 @@ Proc_Exit:
 
                                 .Kin = LW_mstTokhin.TRK_TNK_NUKI
 
-                                .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, RoundingUtil.Com07_RoundKbn), False)
+                                .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, Com07.Com07_RoundKbn), False)
                                 .CanSelect = True
 
                             End With
@@ -1631,13 +1631,13 @@ Proc_Exit:
 
                                 .Kin = LW_mstTokhin.END_TNK_NUKI
 
-                                .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, RoundingUtil.Com07_RoundKbn), False)
+                                .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, Com07.Com07_RoundKbn), False)
                                 .CanSelect = True
 
                             End With
 
                             ' 終売年月日
-                            .EndDay = ToYMDFormat(LW_mstTokhin.END_DAY, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD)
+                            .EndDay = ToYMDFormat(LW_mstTokhin.END_DAY, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
 
                         End With
 
@@ -1689,7 +1689,7 @@ Proc_Exit:
 
                 '得意先納入先商品数量別単価ﾏｽﾀから読込み
 
-                If PI_UriTnkArg.TOKHIN_TANKA_KBN >= Definitions.genmTokhinTankaKbn.TokHin_Sur_Jur Then
+                If PI_UriTnkArg.TOKHIN_TANKA_KBN >= FKDef.genmTokhinTankaKbn.TokHin_Sur_Jur Then
 
                     '納入先が無の場合読込み
 
@@ -1709,7 +1709,7 @@ Proc_Exit:
 
                                 .Kin = LW_mstT_N_Hin_Sur.TRK_TNK_NUKI
 
-                                .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, RoundingUtil.Com07_RoundKbn), False)
+                                .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, Com07.Com07_RoundKbn), False)
                                 .CanSelect = True
 
                             End With
@@ -1719,13 +1719,13 @@ Proc_Exit:
 
                                 .Kin = LW_mstT_N_Hin_Sur.END_TNK_NUKI
 
-                                .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, RoundingUtil.Com07_RoundKbn), False)
+                                .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, Com07.Com07_RoundKbn), False)
                                 .CanSelect = True
 
                             End With
 
                             ' 終売年月日
-                            .EndDay = ToYMDFormat(LW_mstT_N_Hin_Sur.END_DAY, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD)
+                            .EndDay = ToYMDFormat(LW_mstT_N_Hin_Sur.END_DAY, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
 
                         End With
 
@@ -1762,7 +1762,7 @@ Proc_Exit:
 
                                     .Kin = LW_mstT_N_Hin_Sur.TRK_TNK_NUKI
 
-                                    .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, RoundingUtil.Com07_RoundKbn), False)
+                                    .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, Com07.Com07_RoundKbn), False)
                                     .CanSelect = True
 
                                 End With
@@ -1772,13 +1772,13 @@ Proc_Exit:
 
                                     .Kin = LW_mstT_N_Hin_Sur.END_TNK_NUKI
 
-                                    .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, RoundingUtil.Com07_RoundKbn), False)
+                                    .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, Com07.Com07_RoundKbn), False)
                                     .CanSelect = True
 
                                 End With
 
                                 ' 終売年月日
-                                .EndDay = ToYMDFormat(LW_mstT_N_Hin_Sur.END_DAY, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD)
+                                .EndDay = ToYMDFormat(LW_mstT_N_Hin_Sur.END_DAY, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
 
                             End With
 
@@ -1804,7 +1804,7 @@ Proc_Exit:
             Else
 
                 '得意先商品別単価ﾏｽﾀから単価読込み
-                If PI_UriTnkArg.TOKHIN_TANKA_KBN >= Definitions.genmTokhinTankaKbn.TokHin Then
+                If PI_UriTnkArg.TOKHIN_TANKA_KBN >= FKDef.genmTokhinTankaKbn.TokHin Then
 
                     LW_FK02_FL = Read_M54_TOKSK_HIN_TNK(PI_UriTnkArg.TOKSK_CD, PI_HinCd, PI_TankaKbn, LW_mstTokhin, LW_ErrMsg)
 
@@ -1820,7 +1820,7 @@ Proc_Exit:
 
                                 .Kin = LW_mstTokhin.TRK_TNK_NUKI
 
-                                .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, RoundingUtil.Com07_RoundKbn), False)
+                                .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, Com07.Com07_RoundKbn), False)
                                 .CanSelect = True
 
                             End With
@@ -1830,13 +1830,13 @@ Proc_Exit:
 
                                 .Kin = LW_mstTokhin.END_TNK_NUKI
 
-                                .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, RoundingUtil.Com07_RoundKbn), False)
+                                .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, Com07.Com07_RoundKbn), False)
                                 .CanSelect = True
 
                             End With
 
                             ' 終売年月日
-                            .EndDay = ToYMDFormat(LW_mstTokhin.END_DAY, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD)
+                            .EndDay = ToYMDFormat(LW_mstTokhin.END_DAY, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
 
                         End With
 
@@ -1871,7 +1871,7 @@ Proc_Exit:
 
                 '得意先納入先商品数量別単価ﾏｽﾀから読込み
 
-                If PI_UriTnkArg.TOKHIN_TANKA_KBN >= Definitions.genmTokhinTankaKbn.TokHin_Sur_Jur Then
+                If PI_UriTnkArg.TOKHIN_TANKA_KBN >= FKDef.genmTokhinTankaKbn.TokHin_Sur_Jur Then
 
                     '納入先が無の場合読込み
 
@@ -1889,7 +1889,7 @@ Proc_Exit:
 
                                 .Kin = LW_mstT_N_Hin_Sur.TRK_TNK_NUKI
 
-                                .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, RoundingUtil.Com07_RoundKbn), False)
+                                .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, Com07.Com07_RoundKbn), False)
                                 .CanSelect = True
 
                             End With
@@ -1899,13 +1899,13 @@ Proc_Exit:
 
                                 .Kin = LW_mstT_N_Hin_Sur.END_TNK_NUKI
 
-                                .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, RoundingUtil.Com07_RoundKbn), False)
+                                .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, Com07.Com07_RoundKbn), False)
                                 .CanSelect = True
 
                             End With
 
                             ' 終売年月日
-                            .EndDay = ToYMDFormat(LW_mstT_N_Hin_Sur.END_DAY, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD)
+                            .EndDay = ToYMDFormat(LW_mstT_N_Hin_Sur.END_DAY, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
 
                         End With
 
@@ -1940,7 +1940,7 @@ Proc_Exit:
 
                                     .Kin = LW_mstT_N_Hin_Sur.TRK_TNK_NUKI
 
-                                    .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, RoundingUtil.Com07_RoundKbn), False)
+                                    .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, Com07.Com07_RoundKbn), False)
                                     .CanSelect = True
 
                                 End With
@@ -1950,13 +1950,13 @@ Proc_Exit:
 
                                     .Kin = LW_mstT_N_Hin_Sur.END_TNK_NUKI
 
-                                    .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, RoundingUtil.Com07_RoundKbn), False)
+                                    .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, Com07.Com07_RoundKbn), False)
                                     .CanSelect = True
 
                                 End With
 
                                 ' 終売年月日
-                                .EndDay = ToYMDFormat(LW_mstT_N_Hin_Sur.END_DAY, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD)
+                                .EndDay = ToYMDFormat(LW_mstT_N_Hin_Sur.END_DAY, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
 
                             End With
 
@@ -1995,22 +1995,22 @@ Proc_Exit:
 
                         Select Case PI_CutKbn
 
-                            Case Definitions.genmCutTnkKbn.None
+                            Case FKDef.genmCutTnkKbn.None
 
                                 .Kin = LW_AtoDecimalKin
 
-                            Case Definitions.genmCutTnkKbn.CutOnly
+                            Case FKDef.genmCutTnkKbn.CutOnly
 
                                 .Kin = LW_AtoDecimalFrn
 
-                            Case Definitions.genmCutTnkKbn.CutPlus
+                            Case FKDef.genmCutTnkKbn.CutPlus
 
                                 ' CutPlus shows the sum, e.g. 500 + 30 = 530.
                                 .Kin = LW_AtoDecimalKin + LW_AtoDecimalFrn
 
                         End Select
 
-                        .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, RoundingUtil.Com07_RoundKbn), False)
+                        .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, Com07.Com07_RoundKbn), False)
 
                         .CanSelect = True
 
@@ -2039,7 +2039,7 @@ Proc_Exit:
 
                         .Kin = LW_AtoDecimalKin
 
-                        .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, RoundingUtil.Com07_RoundKbn), False)
+                        .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, Com07.Com07_RoundKbn), False)
 
                         .CanSelect = True
 
@@ -2061,7 +2061,7 @@ Proc_Exit:
 
                             .Kin = LW_AtoDecimalKin
 
-                            .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, RoundingUtil.Com07_RoundKbn), False)
+                            .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_UriTnkArg.KNG_HSU_FL, Com07.Com07_RoundKbn), False)
 
                             .CanSelect = True
 
@@ -2171,7 +2171,7 @@ Proc_Exit:
     ''' <param name="PI_Zeirit">消費税率</param>
     ''' <param name="PI_KngHsuFl">金額端数区分</param>
     ''' <param name="PI_TankaKomu">税込単価</param>
-    Private Sub AutoCalc_TankaUti(PI_TankaNuki As Decimal, PI_Zeirit As Decimal, PI_KngHsuFl As Definitions.genmKngHsuFl, ByRef PI_TankaKomu As Decimal)
+    Private Sub AutoCalc_TankaUti(PI_TankaNuki As Decimal, PI_Zeirit As Decimal, PI_KngHsuFl As FKDef.genmKngHsuFl, ByRef PI_TankaKomu As Decimal)
 
         ' Computes price × (1 + rate/100), rounded to gKetaTANKA_SYOSU_CALC digits in the given
         ' mode. Example: 1000 at 10 percent gives 1100. A result outside ±999,999,999, or a
@@ -2182,7 +2182,7 @@ Proc_Exit:
 
         Try
 
-            LW_Tanka = COM07_RoundDecimal(PI_TankaNuki * (1 + PI_Zeirit / 100), gKetaTANKA_SYOSU_CALC, CType(PI_KngHsuFl, RoundingUtil.Com07_RoundKbn), True)
+            LW_Tanka = COM07_RoundDecimal(PI_TankaNuki * (1 + PI_Zeirit / 100), gKetaTANKA_SYOSU_CALC, CType(PI_KngHsuFl, Com07.Com07_RoundKbn), True)
 
             If -999999999D > LW_Tanka OrElse LW_Tanka > 999999999D Then
 
@@ -2472,7 +2472,7 @@ Proc_Exit:
     ''' <returns>0:正常 それ以外:エラー</returns>
     Public Function GetSirTnk(PI_SirTnkArg As gtypFK08SirTnkArg,
                               PI_HinCd As String, PI_TankaKbn As String, ByRef PO_SirTnk As Decimal,
-                              Optional PI_KakerituYouhi As Definitions.genmKakerituYouhi = Definitions.genmKakerituYouhi.NotNeed) As Integer
+                              Optional PI_KakerituYouhi As FKDef.genmKakerituYouhi = FKDef.genmKakerituYouhi.NotNeed) As Integer
 
         ' Purchase-price search: supplier product price (M55), then the product master. Unlike the
         ' sales search, the rate is off by default (NotNeed) and no before-change prices are used.
@@ -2495,7 +2495,7 @@ Proc_Exit:
 
             If IsNothing(PI_KakerituYouhi) = True Then
 
-                LW_FK02_FL = ItemSearch.FK02_Search_Hin(PI_HinCd, False, ItemSearch.UsageFlag.SiyoAll, "", "", "", 0, 0, 0, 0, 0, 0, 0)
+                LW_FK02_FL = FK02.FK02_Search_Hin(PI_HinCd, False, FK02.FK02Siyokbn.SiyoAll, "", "", "", 0, 0, 0, 0, 0, 0, 0)
 
                 If LW_FK02_FL = 0 Then
 
@@ -2505,7 +2505,7 @@ Proc_Exit:
 
                 LW_isUseKakeRate = True
 
-            ElseIf PI_KakerituYouhi = Definitions.genmKakerituYouhi.NotNeed Then
+            ElseIf PI_KakerituYouhi = FKDef.genmKakerituYouhi.NotNeed Then
 
                 LW_KakeRateSet = False
 
@@ -2597,7 +2597,7 @@ Proc_Exit:
             If LW_SirskTnkSet = False Then
 
                 ' Searched here only if not already searched at the top.
-                If LW_isUseKakeRate = False Then LW_FK02_FL = ItemSearch.FK02_Search_Hin(PI_HinCd, False, ItemSearch.UsageFlag.SiyoAll, "", "", "", 0, 0, 0, 0, 0, 0, 0)
+                If LW_isUseKakeRate = False Then LW_FK02_FL = FK02.FK02_Search_Hin(PI_HinCd, False, FK02.FK02Siyokbn.SiyoAll, "", "", "", 0, 0, 0, 0, 0, 0, 0)
 
                 If LW_FK02_FL = 0 Then
 
@@ -2607,19 +2607,19 @@ Proc_Exit:
                         Case "K"
 
                             Select Case PI_SirTnkArg.TKA_SYURUI
-                                Case Definitions.genmSirskTkaSyurui.HyojunUri
+                                Case FKDef.genmSirskTkaSyurui.HyojunUri
 
                                     LW_AtoDecimal = gusrFK02_Hin.JUR_HURI_TNK_NUKI * LW_TKA_KAKE_RATE / 100
 
-                                Case Definitions.genmSirskTkaSyurui.HyojunSir
+                                Case FKDef.genmSirskTkaSyurui.HyojunSir
 
                                     LW_AtoDecimal = gusrFK02_Hin.JUR_HSIR_TNK_NUKI * LW_TKA_KAKE_RATE / 100
 
-                                Case Definitions.genmSirskTkaSyurui.HyojunGenka
+                                Case FKDef.genmSirskTkaSyurui.HyojunGenka
 
                                     LW_AtoDecimal = gusrFK02_Hin.JUR_HGEN_TNK_NUKI * LW_TKA_KAKE_RATE / 100
 
-                                Case Definitions.genmSirskTkaSyurui.SaisyuSirTka
+                                Case FKDef.genmSirskTkaSyurui.SaisyuSirTka
 
                                     ' The last purchase price is used as it stands, without the
                                     ' rate.
@@ -2639,19 +2639,19 @@ Proc_Exit:
                         Case Else
 
                             Select Case PI_SirTnkArg.TKA_SYURUI
-                                Case Definitions.genmSirskTkaSyurui.HyojunUri
+                                Case FKDef.genmSirskTkaSyurui.HyojunUri
 
                                     LW_AtoDecimal = gusrFK02_Hin.SUR_HURI_TNK_NUKI * LW_TKA_KAKE_RATE / 100
 
-                                Case Definitions.genmSirskTkaSyurui.HyojunSir
+                                Case FKDef.genmSirskTkaSyurui.HyojunSir
 
                                     LW_AtoDecimal = gusrFK02_Hin.SUR_HSIR_TNK_NUKI * LW_TKA_KAKE_RATE / 100
 
-                                Case Definitions.genmSirskTkaSyurui.HyojunGenka
+                                Case FKDef.genmSirskTkaSyurui.HyojunGenka
 
                                     LW_AtoDecimal = gusrFK02_Hin.SUR_HGEN_TNK_NUKI * LW_TKA_KAKE_RATE / 100
 
-                                Case Definitions.genmSirskTkaSyurui.SaisyuSirTka
+                                Case FKDef.genmSirskTkaSyurui.SaisyuSirTka
 
                                     If gusrFK02_Hin.SUR_ENDS_TNK_NUKI <> 0 Then
 
@@ -2679,7 +2679,7 @@ Proc_Exit:
             End If
 
             '単価の端数処理
-            LW_AtoDecimal = COM07_RoundDecimal(LW_AtoDecimal, gKetaTANKA_SYOSU_DISP, CType(PI_SirTnkArg.KNG_HSU_FL, RoundingUtil.Com07_RoundKbn), False)
+            LW_AtoDecimal = COM07_RoundDecimal(LW_AtoDecimal, gKetaTANKA_SYOSU_DISP, CType(PI_SirTnkArg.KNG_HSU_FL, Com07.Com07_RoundKbn), False)
 
             PO_SirTnk = LW_AtoDecimal
 
@@ -2748,7 +2748,7 @@ Proc_Exit:
 
             End With
 
-            LW_FK02_FL = ItemSearch.FK02_Search_Hin(PI_HinCd, False, ItemSearch.UsageFlag.SiyoAll, "", "", "", 0, 0, 0, 0, 0, 0, 0)
+            LW_FK02_FL = FK02.FK02_Search_Hin(PI_HinCd, False, FK02.FK02Siyokbn.SiyoAll, "", "", "", 0, 0, 0, 0, 0, 0, 0)
 
             If LW_FK02_FL = 0 Then
 
@@ -2764,7 +2764,7 @@ Proc_Exit:
 
                             .Kin = gusrFK02_Hin.JUR_HURI_TNK_NUKI
 
-                            .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_SirTnkArg.KNG_HSU_FL, RoundingUtil.Com07_RoundKbn), False)
+                            .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_SirTnkArg.KNG_HSU_FL, Com07.Com07_RoundKbn), False)
                             .IsUseKakeRate = LW_KakeRateSet
                             .CanSelect = True
 
@@ -2774,14 +2774,14 @@ Proc_Exit:
 
                             .TrkTnk.Kin = gusrFK02_Hin.JUR_HSIR_TNK_NUKI
 
-                            .TrkTnk.Kin = COM07_RoundDecimal(.TrkTnk.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_SirTnkArg.KNG_HSU_FL, RoundingUtil.Com07_RoundKbn), False)
+                            .TrkTnk.Kin = COM07_RoundDecimal(.TrkTnk.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_SirTnkArg.KNG_HSU_FL, Com07.Com07_RoundKbn), False)
                             .TrkTnk.IsUseKakeRate = LW_KakeRateSet
                             .TrkTnk.CanSelect = True
 
                             .EndTnk.Kin = gusrFK02_Hin.JUR_ENDS_TNK_NUKI
                             .EndTnk.CanSelect = .EndTnk.Kin <> 0
 
-                            .EndDay = ToYMDFormat(gusrFK02_Hin.JUR_ENDS_DAY, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD)
+                            .EndDay = ToYMDFormat(gusrFK02_Hin.JUR_ENDS_DAY, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
 
                         End With
 
@@ -2789,7 +2789,7 @@ Proc_Exit:
 
                             .Kin = gusrFK02_Hin.JUR_HGEN_TNK_NUKI
 
-                            .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_SirTnkArg.KNG_HSU_FL, RoundingUtil.Com07_RoundKbn), False)
+                            .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_SirTnkArg.KNG_HSU_FL, Com07.Com07_RoundKbn), False)
                             .IsUseKakeRate = LW_KakeRateSet
                             .CanSelect = True
 
@@ -2797,22 +2797,22 @@ Proc_Exit:
 
                         Select Case PI_SirTnkArg.TKA_SYURUI
 
-                            Case Definitions.genmSirskTkaSyurui.HyojunUri
+                            Case FKDef.genmSirskTkaSyurui.HyojunUri
 
                                 m_FK08Info.InitRowIdx = rowIdSir.HURI_TNK
                                 m_FK08Info.InitColIdx = FK08ColIdx.TrkTnk
 
-                            Case Definitions.genmSirskTkaSyurui.HyojunSir
+                            Case FKDef.genmSirskTkaSyurui.HyojunSir
 
                                 m_FK08Info.InitRowIdx = rowIdSir.HSIR_TNK
                                 m_FK08Info.InitColIdx = FK08ColIdx.TrkTnk
 
-                            Case Definitions.genmSirskTkaSyurui.HyojunGenka
+                            Case FKDef.genmSirskTkaSyurui.HyojunGenka
 
                                 m_FK08Info.InitRowIdx = rowIdSir.HGEN_TNK
                                 m_FK08Info.InitColIdx = FK08ColIdx.TrkTnk
 
-                            Case Definitions.genmSirskTkaSyurui.SaisyuSirTka
+                            Case FKDef.genmSirskTkaSyurui.SaisyuSirTka
 
                                 ' SaisyuSirTka starts on the standard purchase row, at the end
                                 ' price when the master has one.
@@ -2838,7 +2838,7 @@ Proc_Exit:
 
                             .Kin = gusrFK02_Hin.SUR_HURI_TNK_NUKI
 
-                            .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_SirTnkArg.KNG_HSU_FL, RoundingUtil.Com07_RoundKbn), False)
+                            .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_SirTnkArg.KNG_HSU_FL, Com07.Com07_RoundKbn), False)
                             .IsUseKakeRate = LW_KakeRateSet
                             .CanSelect = True
 
@@ -2848,14 +2848,14 @@ Proc_Exit:
 
                             .TrkTnk.Kin = gusrFK02_Hin.SUR_HSIR_TNK_NUKI
 
-                            .TrkTnk.Kin = COM07_RoundDecimal(.TrkTnk.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_SirTnkArg.KNG_HSU_FL, RoundingUtil.Com07_RoundKbn), False)
+                            .TrkTnk.Kin = COM07_RoundDecimal(.TrkTnk.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_SirTnkArg.KNG_HSU_FL, Com07.Com07_RoundKbn), False)
                             .TrkTnk.IsUseKakeRate = LW_KakeRateSet
                             .TrkTnk.CanSelect = True
 
                             .EndTnk.Kin = gusrFK02_Hin.SUR_ENDS_TNK_NUKI
                             .EndTnk.CanSelect = .EndTnk.Kin <> 0
 
-                            .EndDay = ToYMDFormat(gusrFK02_Hin.SUR_ENDS_DAY, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD)
+                            .EndDay = ToYMDFormat(gusrFK02_Hin.SUR_ENDS_DAY, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
 
                         End With
 
@@ -2863,7 +2863,7 @@ Proc_Exit:
 
                             .Kin = gusrFK02_Hin.SUR_HGEN_TNK_NUKI
 
-                            .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_SirTnkArg.KNG_HSU_FL, RoundingUtil.Com07_RoundKbn), False)
+                            .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_SirTnkArg.KNG_HSU_FL, Com07.Com07_RoundKbn), False)
                             .IsUseKakeRate = LW_KakeRateSet
                             .CanSelect = True
 
@@ -2871,22 +2871,22 @@ Proc_Exit:
 
                         Select Case PI_SirTnkArg.TKA_SYURUI
 
-                            Case Definitions.genmSirskTkaSyurui.HyojunUri
+                            Case FKDef.genmSirskTkaSyurui.HyojunUri
 
                                 m_FK08Info.InitRowIdx = rowIdSir.HURI_TNK
                                 m_FK08Info.InitColIdx = FK08ColIdx.TrkTnk
 
-                            Case Definitions.genmSirskTkaSyurui.HyojunSir
+                            Case FKDef.genmSirskTkaSyurui.HyojunSir
 
                                 m_FK08Info.InitRowIdx = rowIdSir.HSIR_TNK
                                 m_FK08Info.InitColIdx = FK08ColIdx.TrkTnk
 
-                            Case Definitions.genmSirskTkaSyurui.HyojunGenka
+                            Case FKDef.genmSirskTkaSyurui.HyojunGenka
 
                                 m_FK08Info.InitRowIdx = rowIdSir.HGEN_TNK
                                 m_FK08Info.InitColIdx = FK08ColIdx.TrkTnk
 
-                            Case Definitions.genmSirskTkaSyurui.SaisyuSirTka
+                            Case FKDef.genmSirskTkaSyurui.SaisyuSirTka
 
                                 m_FK08Info.InitRowIdx = rowIdSir.HSIR_TNK
 
@@ -2935,7 +2935,7 @@ Proc_Exit:
 
                                 .Kin = LW_mstSirsk.TRK_TNK_NUKI
 
-                                .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_SirTnkArg.KNG_HSU_FL, RoundingUtil.Com07_RoundKbn), False)
+                                .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_SirTnkArg.KNG_HSU_FL, Com07.Com07_RoundKbn), False)
                                 .CanSelect = True
 
                             End With
@@ -2945,13 +2945,13 @@ Proc_Exit:
 
                                 .Kin = LW_mstSirsk.END_TNK_NUKI
 
-                                .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_SirTnkArg.KNG_HSU_FL, RoundingUtil.Com07_RoundKbn), False)
+                                .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_SirTnkArg.KNG_HSU_FL, Com07.Com07_RoundKbn), False)
                                 .CanSelect = True
 
                             End With
 
                             ' 終売年月日
-                            .EndDay = ToYMDFormat(LW_mstSirsk.END_DAY, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD)
+                            .EndDay = ToYMDFormat(LW_mstSirsk.END_DAY, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
 
                         End With
 
@@ -2996,7 +2996,7 @@ Proc_Exit:
 
                                 .Kin = LW_mstSirsk.TRK_TNK_NUKI
 
-                                .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_SirTnkArg.KNG_HSU_FL, RoundingUtil.Com07_RoundKbn), False)
+                                .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_SirTnkArg.KNG_HSU_FL, Com07.Com07_RoundKbn), False)
                                 .CanSelect = True
 
                             End With
@@ -3006,13 +3006,13 @@ Proc_Exit:
 
                                 .Kin = LW_mstSirsk.END_TNK_NUKI
 
-                                .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_SirTnkArg.KNG_HSU_FL, RoundingUtil.Com07_RoundKbn), False)
+                                .Kin = COM07_RoundDecimal(.Kin, gKetaTANKA_SYOSU_DISP, CType(PI_SirTnkArg.KNG_HSU_FL, Com07.Com07_RoundKbn), False)
                                 .CanSelect = True
 
                             End With
 
                             ' 終売年月日
-                            .EndDay = ToYMDFormat(LW_mstSirsk.END_DAY, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD)
+                            .EndDay = ToYMDFormat(LW_mstSirsk.END_DAY, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
 
                         End With
 
@@ -3411,7 +3411,7 @@ Proc_Exit:
 
         ' Index 0, 1 and 2 stand for dimensions 1, 2 and 4, in that order.
         Dim LW_Wari(2) As Decimal
-        Dim LW_WariKbn(2) As Definitions.genmWariKbn
+        Dim LW_WariKbn(2) As FKDef.genmWariKbn
         Dim LW_DecVal(2) As Decimal
 
         Try
@@ -3521,7 +3521,7 @@ Proc_Exit:
             ' percent, gives 20 + 50 + 30, so PO_Tnk becomes 1100.
             For j As Integer = 0 To 2
 
-                If LW_WariKbn(j) = Definitions.genmWariKbn.Kin Then
+                If LW_WariKbn(j) = FKDef.genmWariKbn.Kin Then
 
                     LW_Wari(j) = LW_DecVal(j)
 
@@ -3530,7 +3530,7 @@ Proc_Exit:
                     ' The percent is first cut to a whole number, so 5.7 becomes 5. Base times
                     ' percent over 100 is then rounded to a whole amount in UpDown mode, so a
                     ' percent extra never carries decimals even when the unit price does.
-                    LW_Wari(j) = COM07_RoundDecimal(PO_Tnk * (CDec(COM07_RoundDecimal(LW_DecVal(j), 0, RoundingUtil.Com07_RoundKbn.Down, False)) / 100), 0, RoundingUtil.Com07_RoundKbn.UpDown, False)
+                    LW_Wari(j) = COM07_RoundDecimal(PO_Tnk * (CDec(COM07_RoundDecimal(LW_DecVal(j), 0, Com07.Com07_RoundKbn.Down, False)) / 100), 0, Com07.Com07_RoundKbn.UpDown, False)
 
                 End If
 

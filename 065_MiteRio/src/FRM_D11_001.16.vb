@@ -41,7 +41,7 @@ Partial Public Class FRM_D11_001
             End With
 
             '入力コントロールに表示
-            With MDL_Main.g_CopySetting
+            With MDL_D11_Main.g_CopySetting
                 txtDenNo.Text = strDenNo
                 txtDenNo.Modified = False
                 txtJyuNo.Text = ""
@@ -750,8 +750,8 @@ Partial Public Class FRM_D11_001
     Private Sub Uwagaki_TotalByZeirit(ByVal PI_idx As Integer)
         '税率別集計に旧伝票の一括税を上書き
         If g_TotalByZeirit.Count > 0 Then
-            Dim aryDat As MDL_Main.typTotalByZeirit
-            aryDat = New MDL_Main.typTotalByZeirit
+            Dim aryDat As MDL_D11_Main.typTotalByZeirit
+            aryDat = New MDL_D11_Main.typTotalByZeirit
             For i As Integer = 0 To g_TotalByZeirit.Count - 1
                 aryDat = g_TotalByZeirit(i)
                 ' ZEIRIT on the old line is converted with CDec so the comparison is decimal to

@@ -1,4 +1,4 @@
-Option Strict Off
+﻿Option Strict Off
 Option Explicit On
 
 Imports GrapeCity.Win.Editors
@@ -538,15 +538,6 @@ Partial Public Class FRM_D11_001
 #End Region
 
 #Region " 納入先コード "
-
-    Private Structure typNounyuKnskInitJoken
-        Dim JigyouCd As String
-        Dim TokskCd As String
-        Sub Initialize()
-            JigyouCd = ""
-            TokskCd = ""
-        End Sub
-    End Structure
 
     Private Sub txtNounyuCd_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtNounyuCd.KeyDown
 

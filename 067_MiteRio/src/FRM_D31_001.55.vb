@@ -14,7 +14,7 @@ Partial Public Class FRM_D31_001
     '-----------------------------------------------------------------------
     '   フォームモードの定義
     '-----------------------------------------------------------------------
-    Private Enum MyMode As Integer
+    Friend Enum MyMode As Integer
         ''' <summary>
         ''' InitErr is 0, the default of an unassigned MyMode, so a mode that was never set reads as
         ''' an initialization error.

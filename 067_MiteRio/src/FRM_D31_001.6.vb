@@ -303,14 +303,14 @@ Partial Public Class FRM_D31_001
                             ' A processing slip limits the order-line lookup to processing-only
                             ' lines. Every other slip looks up purchase lines.
                             If m_Target.KAKOU_FL = FKDef.genmKakouFl.Kakou Then
-                                eKakou = FK03HtuMei.genmFK03HtuMei_KakouFlBit.KakouOnly
+                                eKakou = FK03HtuMei.genmFK03HtuMei_KakouFlBit.Kakou
                             Else
-                                eKakou = FK03HtuMei.genmFK03HtuMei_KakouFlBit.Shiire
+                                eKakou = FK03HtuMei.genmFK03HtuMei_KakouFlBit.Sir
                             End If
                             ' Order-line detail viewing is allowed only when the user holds both
                             ' the use and the inquiry permission.
-                            nRtn = FK03HtuMei.ShowSansyo(Me, m_Sirsk.CD, True, FK03HtuMei.genmFK03HtuMei_HtuStateBit.SagasuKnskOhpak, _
-                                                     FK03HtuMei.genmFK03HtuMei_NyuukaFlBit.Shiire, eKakou, siri, _
+                            nRtn = FK03HtuMei.ShowSansyo(Me, m_Sirsk.CD, True, FK03HtuMei.genmFK03HtuMei_HtuStateBit.Htu Or FK03HtuMei.genmFK03HtuMei_HtuStateBit.Mit, _
+                                                     FK03HtuMei.genmFK03HtuMei_NyuukaFlBit.Mi, eKakou, siri, _
                                                      FK01.FK01_Kengen_CanUse(m_nKyokaKbn_HtuDsp) And FK01.FK01_Kengen_CanSyokai(m_nKyokaKbn_HtuDsp), strEditor, 0)
                             ' After the lookup dialog closes, this screen is brought back to the
                             ' front.

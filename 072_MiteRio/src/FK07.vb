@@ -477,7 +477,8 @@ Module FK07
     Public Function FK07_SetHinsyuLst(ByRef PO_Hinsyu() As FK07.gtypFK07Hinsyu,
                                ByRef PO_CboBox As Ctl_GcColorCombo,
                                ByRef PO_ErrMsg As String,
-                               Optional ByVal PI_FirstBlank As Boolean = True) As Integer
+                               Optional ByVal PI_FirstBlank As Boolean = True,
+                               Optional ByVal PI_Where As String = "") As Integer
 
         ' Same flow and return codes as FK07_SetDenkuLst, but the blank first entry is on by
         ' default.
@@ -511,6 +512,7 @@ Module FK07
             ' Only rows with SIYO_KBN 1 are listed, and unlike FK07_SetDenkuLst there is no
             ' parameter to widen this.
             strSQL &= " M62.SIYO_KBN = " & 1 & " AND "
+            If PI_Where <> "" Then strSQL &= " (" & PI_Where & ") AND "
             strSQL &= " M62.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
             strSQL &= "ORDER BY "
             ' Entries are ordered by JUNJO, not by code, so array and combo order follow JUNJO.
@@ -573,6 +575,19 @@ Module FK07
 
         Return FuncRet
 
+    End Function
+
+    ''' <summary>
+    ''' 商品種別リストを設定（伝票分類を渡す呼び方: D11/D31/D41/D61/受注入力）。
+    ''' M62_HIN_SYU に伝票分類の列はないので PI_DenSyu では絞らず、PI_Where を条件に加える。
+    ''' </summary>
+    Public Function FK07_SetHinsyuLst(ByVal PI_DenSyu As String,
+                               ByRef PO_Hinsyu() As FK07.gtypFK07Hinsyu,
+                               ByRef PO_CboBox As Ctl_GcColorCombo,
+                               ByRef PO_ErrMsg As String,
+                               ByVal PI_Where As String,
+                               Optional ByVal PI_FirstBlank As Boolean = True) As Integer
+        Return FK07_SetHinsyuLst(PO_Hinsyu, PO_CboBox, PO_ErrMsg, PI_FirstBlank, PI_Where)
     End Function
 
     ''' <summary>

@@ -4,7 +4,7 @@ Imports GrapeCity.Win.Editors
 
 
 Partial Public Class FRM_D61_001
-    Inherits Lornefen.Api.FRM_COM01_001
+    Inherits FRM_COM01_001
 
 
     '@@@ □新規モード移行時の処理①（品名コードが入力されたあと）

@@ -74,14 +74,14 @@ Partial Public Class FRM_D61_001
     ''' 汎用入力
     ''' </summary>
     ''' <remarks></remarks>
-    Private Const C_HTUINP_EXENAME As String = "SeldaFen_D21.exe"
+    Private Const C_HTUINP_EXENAME As String = "FkHb_D21.exe"
 
     '20201207 追加開始
     ''' <summary>
     ''' 生産実績一覧
     ''' </summary>
     ''' <remarks></remarks>
-    Private Const C_PRDLST_EXENAME As String = "SeldaFen_DL61.exe"
+    Private Const C_PRDLST_EXENAME As String = "FkHb_DL61.exe"
 
     ''' <summary>
     ''' 受注確認

@@ -16,22 +16,22 @@ Public Class FRM_FK29_LotCheck
     Private Const C_GAMEN_NAME As String = "リレー済Lot確認"   '子画面の
 
     Private Const C_URIINP_PGID As String = "D11"            '売上入力
-    Private Const C_URIINP_EXENAME As String = "SeldaFen_D11.exe" '売上入力EXE名
+    Private Const C_URIINP_EXENAME As String = "FkHb_D11.exe" '売上入力EXE名
 
     Private Const C_SIRINP_PGID As String = "D31"            '仕入入力
-    Private Const C_SIRINP_EXENAME As String = "SeldaFen_D31.exe" '仕入入力EXE名
+    Private Const C_SIRINP_EXENAME As String = "FkHb_D31.exe" '仕入入力EXE名
 
     Private Const C_NSKINP_PGID As String = "D41"            '入出庫入力
-    Private Const C_NSKINP_EXENAME As String = "SeldaFen_D41.exe" '入出庫入力EXE名
+    Private Const C_NSKINP_EXENAME As String = "FkHb_D41.exe" '入出庫入力EXE名
 
     Private Const C_CUTINP_PGID As String = "D63"            '切断入力
-    Private Const C_CUTINP_EXENAME As String = "SeldaFen_D63.exe" '切断入力EXE名
+    Private Const C_CUTINP_EXENAME As String = "FkHb_D63.exe" '切断入力EXE名
 
     Private Const C_PRDINP_PGID As String = "D61"            '生産入力
-    Private Const C_PRDINP_EXENAME As String = "ElviRio.exe" '生産入力EXE名
+    Private Const C_PRDINP_EXENAME As String = "FkHb_D61.exe" '生産入力EXE名
 
     Private Const C_MACINP_PGID As String = "D65"            '加工入力
-    Private Const C_MACINP_EXENAME As String = "SeldaFen_D65.exe" '加工入力EXE名
+    Private Const C_MACINP_EXENAME As String = "FkHb_D65.exe" '加工入力EXE名
 
     '列インデックス定義
     Private Enum colIdx

@@ -5,7 +5,7 @@ Public Class FRM_D65_002
     '------------------------------------------------------------------------------------------------------
     Private Sub FRM_D65_002_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         'ショートカットキー制御
-        ControlDefaults.SetShortcuts(Me, GcShortcut1, Nothing, True)
+        CtlDef.SetShortcuts(Me, GcShortcut1, Nothing, True)
         ' This overrides the designer's MiddleLeft so multi-line notes start at the top.
         txtHd_Bikou.ContentAlignment = ContentAlignment.TopLeft
 
@@ -106,7 +106,7 @@ Public Class FRM_D65_002
     '**************************************************
     Private Sub FRM_D65_002_KeyDown(sender As Object, e As KeyEventArgs) Handles MyBase.KeyDown
         '入力可、かつ非警告状態の場合
-        If Not ControlDefaults.GetCustomControlIsDroppedDown(ActiveControl) AndAlso _
+        If Not CtlDef.GetCustomControlIsDroppedDown(ActiveControl) AndAlso _
             Me.Enabled Then
 
             ' KeyPreview lets the form see these keys first. Handled stops them from reaching the

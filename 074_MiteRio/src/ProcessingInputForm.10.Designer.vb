@@ -1,5 +1,5 @@
 Partial Class ProcessingInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     Friend WithEvents Panel1 As Panel
     Friend WithEvents txtNounyuNm2 As Ctl_GcColorText

@@ -1,5 +1,5 @@
 Partial Public Class ProcessingInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' Nothing is set between the markers, so this returns 0 unless an exception occurs.
@@ -100,13 +100,13 @@ Partial Public Class ProcessingInputForm
                     Exit Function
                 End If
 
-                LC_Rtn = SpdComm.AddNamedStyle_Currency(DetailSpread, C_STYLENAME_SUR, GlobalSettings.gKetaSUR_SYOSU_DISP, -9999999, 9999999,
+                LC_Rtn = SpdComm.AddNamedStyle_Currency(DetailSpread, C_STYLENAME_SUR, FK01.gKetaSUR_SYOSU_DISP, -9999999, 9999999,
                                                 True, PO_ErrMsg, True, True, True,
                                                 FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.Yes)
                 If LC_Rtn <> 0 Then
                     Exit Function
                 End If
-                LC_Rtn = SpdComm.AddNamedStyle_Currency(DetailSpread, C_STYLENAME_JUR, GlobalSettings.gKetaJUR_SYOSU_DISP, -9999999, 9999999,
+                LC_Rtn = SpdComm.AddNamedStyle_Currency(DetailSpread, C_STYLENAME_JUR, FK01.gKetaJUR_SYOSU_DISP, -9999999, 9999999,
                                                 True, PO_ErrMsg, True, True, True,
                                                 FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.Yes)
                 If LC_Rtn <> 0 Then
@@ -147,7 +147,7 @@ Partial Public Class ProcessingInputForm
                 If LC_Rtn <> 0 Then
                     Exit Function
                 End If
-                LC_Rtn = SpdComm.AddNamedStyle_Currency(DetailSpread, C_STYLENAME_NAGASA, GlobalSettings.gKetaNAGASA_SYOSU_DISP, -9999999, 9999999,
+                LC_Rtn = SpdComm.AddNamedStyle_Currency(DetailSpread, C_STYLENAME_NAGASA, FK01.gKetaNAGASA_SYOSU_DISP, -9999999, 9999999,
                                                 True, PO_ErrMsg, True, True, True,
                                                 FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.Yes)
                 If LC_Rtn <> 0 Then
@@ -157,8 +157,8 @@ Partial Public Class ProcessingInputForm
 
                 ' Decimal places for styMacSur are the larger of the quantity and weight display
                 ' settings. For example, 2 for quantity and 3 for weight gives 3 places.
-                LC_DECIMAL_INT = GlobalSettings.gKetaSUR_SYOSU_DISP
-                If GlobalSettings.gKetaJUR_SYOSU_DISP > GlobalSettings.gKetaSUR_SYOSU_DISP Then LC_DECIMAL_INT = GlobalSettings.gKetaJUR_SYOSU_DISP
+                LC_DECIMAL_INT = FK01.gKetaSUR_SYOSU_DISP
+                If FK01.gKetaJUR_SYOSU_DISP > FK01.gKetaSUR_SYOSU_DISP Then LC_DECIMAL_INT = FK01.gKetaJUR_SYOSU_DISP
                 LC_DECIMAL_MIN = -9999999
                 LC_DECIMAL_MAX = 9999999
                 LC_Rtn = SpdComm.AddNamedStyle_Currency(DetailSpread, C_STYLENAME_SIR_SUR, LC_DECIMAL_INT, CDbl(LC_DECIMAL_MIN), CDbl(LC_DECIMAL_MAX), True,
@@ -171,7 +171,7 @@ Partial Public Class ProcessingInputForm
                 End If
 
 
-                LC_Rtn = SpdComm.AddNamedStyle_Currency(DetailSpread, C_STYLENAME_TANKA, GlobalSettings.gKetaTANKA_SYOSU_DISP, -999999999, 999999999,
+                LC_Rtn = SpdComm.AddNamedStyle_Currency(DetailSpread, C_STYLENAME_TANKA, FK01.gKetaTANKA_SYOSU_DISP, -999999999, 999999999,
                                                 True, PO_ErrMsg, True, True, True,
                                                 FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.Yes)
                 If LC_Rtn <> 0 Then
@@ -457,13 +457,13 @@ Partial Public Class ProcessingInputForm
                                 .ValueAsNewRow = ""
                             Case FieldId.IT_ZaiInf_Zaiko_Youhi
                                 .CellStyleNm = C_STYLENAME_INTEGER
-                                .ValueAsNewRow = Definitions.StockNeedFlag.NotNeed
+                                .ValueAsNewRow = FKDef.genmZaikoYouhi.NotNeed
                             Case FieldId.IT_ZaiInf_LotFl
                                 .CellStyleNm = C_STYLENAME_INTEGER
-                                .ValueAsNewRow = Definitions.genmLotFl.Normal
+                                .ValueAsNewRow = FKDef.genmLotFl.Normal
                             Case FieldId.IT_ZaiInf_JurHsouFl
                                 .CellStyleNm = C_STYLENAME_INTEGER
-                                .ValueAsNewRow = Definitions.genmJurHsuFl.MarumeJis
+                                .ValueAsNewRow = FKDef.genmJurHsuFl.MarumeJis
                             Case FieldId.IT_ZaiInf_Hijyu
                                 .CellStyleNm = C_STYLENAME_HIJYU
                                 .ValueAsNewRow = 0D
@@ -472,13 +472,13 @@ Partial Public Class ProcessingInputForm
                                 .ValueAsNewRow = 0D
                             Case FieldId.IT_ZaiInf_JurKeiFl
                                 .CellStyleNm = C_STYLENAME_INTEGER
-                                .ValueAsNewRow = Definitions.genmJurKeiFl.NotNeed
+                                .ValueAsNewRow = FKDef.genmJurKeiFl.NotNeed
                             Case FieldId.IT_ZaiInf_GenkaHou
                                 .CellStyleNm = C_STYLENAME_INTEGER
-                                .ValueAsNewRow = Definitions.genmGenkaHou.StandardCost
+                                .ValueAsNewRow = FKDef.genmGenkaHou.StandardCost
                             Case FieldId.IT_ZaiInf_KngHsuFl
                                 .CellStyleNm = C_STYLENAME_INTEGER
-                                .ValueAsNewRow = Definitions.genmKngHsuFl.Down
+                                .ValueAsNewRow = FKDef.genmKngHsuFl.Down
                             Case FieldId.IT_ZaiInf_Zaikou_Tanka
                                 .CellStyleNm = C_STYLENAME_TANKA
                                 .ValueAsNewRow = 0D
@@ -560,7 +560,7 @@ Partial Public Class ProcessingInputForm
 
             KeyNms.Clear()
 
-            ControlDefs.SetShortcuts(Me, GcShortcut1, KeyNms.ToArray, False)
+            CtlDef.SetShortcuts(Me, GcShortcut1, KeyNms.ToArray, False)
 
             SetShortcutsAll = 0
 
@@ -585,7 +585,7 @@ Partial Public Class ProcessingInputForm
 
             ' When lots are not needed, both the lot number and the lot stock fields are switched
             ' off together. Their header captions are blanked so the columns show no title.
-            If GlobalSettings.gunyLOT_YOUHI <> Definitions.genmLotYouhi.Need Then
+            If FK01.gunyLOT_YOUHI <> FKDef.genmLotYouhi.Need Then
                 With m_SpdInfo.Fld(FieldId.HD_LotNo)
                     ' IsYuko is cleared only here. The order-number fields hidden in
                     ' DispSetting_By_DenpyoKinou keep their IsYuko setting.
@@ -623,12 +623,12 @@ Partial Public Class ProcessingInputForm
             ' The spec column's caption always comes from settings, whatever the order-number
             ' flag.
             With m_SpdInfo.Fld(FieldId.HD_Kikaku)
-                spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = GlobalSettings.gstrKIKAKU_TITLE
+                spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = FK01.gstrKIKAKU_TITLE
             End With
 
             ' The six order-number, delivery-date and customer-name controls are shown or hidden
             ' as one group by the same flag.
-            If GlobalSettings.gkinoMAC_USE_JYUNO Then
+            If FK01.gkinoMAC_USE_JYUNO Then
                 lblJyuTitle.Visible = True
                 OrderNoTextBox.Visible = True
                 lblJyuNoukiTitle.Visible = True
@@ -646,7 +646,7 @@ Partial Public Class ProcessingInputForm
 
             ' With order numbers off, HD_ImeNo and HD_HinBetu are also hidden and skipped, and
             ' their captions are blanked.
-            If Not GlobalSettings.gkinoMAC_USE_JYUNO Then
+            If Not FK01.gkinoMAC_USE_JYUNO Then
                 With m_SpdInfo.Fld(FieldId.HD_ImeNo)
                     .IsDisp = False
                     .IsSkip = True

@@ -1,5 +1,5 @@
 Partial Class ProcessingInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     Friend WithEvents txtEditorStr_Nm As Ctl_GcColorText
     Friend WithEvents DropDownButton8 As GrapeCity.Win.Editors.DropDownButton

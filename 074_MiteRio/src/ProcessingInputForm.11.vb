@@ -1,5 +1,5 @@
 Partial Public Class ProcessingInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '------------------------------------------------------------------------------------
     '　機能：項目スキップ設定しているコントロールのスキップ設定を行う

@@ -1,5 +1,5 @@
 Partial Class ProcessingInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     Friend WithEvents txtZai_LotNo_5 As Ctl_GcColorText
     Friend WithEvents txtZai_LineNo_5 As Ctl_GcColorText

@@ -2,7 +2,7 @@ Imports FarPoint.Win.Spread
 
 
 Partial Public Class ProcessingInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "定数宣言"
 
@@ -252,7 +252,7 @@ Partial Public Class ProcessingInputForm
                     'KEY情報：すべて入力可
                     SetChildCtrlEnabled(Me.pnlKey, True)
                     '仮伝票No採番の場合は変更か否かによらず伝票No入力項目はRead-Onlyとする
-                    If m_Saiban.SAIBANHOU = CostDefinitions.genmSaibanHou.Nyuryoku Then
+                    If m_Saiban.SAIBANHOU = FKDef.genmSaibanHou.Nyuryoku Then
                         '入力採番：仮伝票採番禁止コードに関わらず通常表示
                         lblDenNo_Title.Text = "伝票No"
                         txtDenNo.ReadOnly = False
@@ -262,7 +262,7 @@ Partial Public Class ProcessingInputForm
                         txtDenNo.ReadOnly = True
                     End If
                     '受注No、仕入先コードの入力制御は機能設定に従う
-                    If GlobalSettings.gkinoSIR_HISSU_HTUNO = True Then
+                    If FK01.gkinoSIR_HISSU_HTUNO = True Then
                         OrderNoTextBox.ReadOnly = True
                         txtSirskCd.ReadOnly = True
                     Else
@@ -383,7 +383,7 @@ Partial Public Class ProcessingInputForm
                     SetChildCtrlEnabled(Me.pnlKey, False)
                     '採番方法が入力採番の場合、新規追加時はパラメータで渡されてきた
                     '伝票Noを初期表示し、修正可能としておく
-                    If PI_Mode = MyMode.Add2 And m_Saiban.SAIBANHOU = CostDefinitions.genmSaibanHou.Nyuryoku Then
+                    If PI_Mode = MyMode.Add2 And m_Saiban.SAIBANHOU = FKDef.genmSaibanHou.Nyuryoku Then
                         txtDenNo.Enabled = True
                         txtDenNo.ReadOnly = False
                     End If
@@ -555,15 +555,15 @@ Partial Public Class ProcessingInputForm
                 Select Case PI_Mode
                     Case MyMode.Add_1, MyMode.Add2
                         .Text = "新規伝票"
-                        .BackColor = GlobalSettings.gcolorModeNew
+                        .BackColor = FK01.gcolorModeNew
 
                     Case MyMode.Edit_1, MyMode.Edit2, MyMode.QuickEditWithAutoUnload
                         .Text = "伝票修正"
-                        .BackColor = GlobalSettings.gcolorModeEdt
+                        .BackColor = FK01.gcolorModeEdt
 
                     Case MyMode.Delete_1, MyMode.Delete_2, MyMode.QuickDeleteWithAutoUnload
                         .Text = "伝票削除"
-                        .BackColor = GlobalSettings.gcolorModeDel
+                        .BackColor = FK01.gcolorModeDel
 
                     Case Else
                         .Text = ""
@@ -644,7 +644,7 @@ Partial Public Class ProcessingInputForm
 
     ''' <summary>
     ''' Enables or locks a panel as a whole and sets its back color to match: transparent when
-    ''' enabled, ControlDefaults.lockedBackColor when locked.
+    ''' enabled, CtlDef.lockedBackColor when locked.
     ''' </summary>
     Private Sub ChangeEnabled_Panel(ByRef PI_Panel As System.Windows.Forms.Panel, ByVal PI_Enabled As Boolean)
 
@@ -654,7 +654,7 @@ Partial Public Class ProcessingInputForm
                 .BackColor = Color.Transparent
             Else
                 .Enabled = False
-                .BackColor = ControlDefaults.lockedBackColor
+                .BackColor = CtlDef.lockedBackColor
             End If
 
             '特別色処理
@@ -662,7 +662,7 @@ Partial Public Class ProcessingInputForm
                 ' Checked after the requested state is applied, so KakouFlPanel stays locked
                 ' whenever KakouFl_Henko is False, even when enabling was asked for.
                 .Enabled = False
-                .BackColor = ControlDefaults.lockedBackColor
+                .BackColor = CtlDef.lockedBackColor
             End If
         End With
     End Sub

@@ -1,5 +1,5 @@
 Partial Class ProcessingInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     Friend WithEvents txtZai_Gentanka_3 As Ctl_GcColorNum
     Friend WithEvents txtZai_GtankaKbn_3 As Ctl_GcColorText

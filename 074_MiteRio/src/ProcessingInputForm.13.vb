@@ -10,7 +10,7 @@ Imports GrapeCity.Win.Editors
 ''' 画面情報(ProcessingInputForm)
 ''' </summary>   
 Partial Public Class ProcessingInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "定数定義(Const)"
     ''画面名

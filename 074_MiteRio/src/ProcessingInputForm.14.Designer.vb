@@ -1,5 +1,5 @@
 Partial Class ProcessingInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 #Region "Windows フォーム デザイナで生成されたコード "
 
     Friend WithEvents txtZai_Sunpou4_2 As Ctl_GcColorNum

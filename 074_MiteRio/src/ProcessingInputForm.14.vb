@@ -4,7 +4,7 @@ Imports System.ComponentModel
 Imports GrapeCity.Win.Editors
 
 Partial Public Class ProcessingInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 
     '---<< 伝区一覧テーブルから使用分を抽出したもの >>
@@ -132,7 +132,7 @@ Partial Public Class ProcessingInputForm
             mystrDenkuNo = SpdComm.GetCellValue_String(spd1_Main, myiRow + m_SpdInfo.Fld(30).Dan, m_SpdInfo.Fld(30).Retu)
             ' Reads field 30 before the Select below writes anything. For tag 1 this is the value
             ' before the new one is stored.
-            RateMasterLookup.FK07_GetDenkuIdx(m_DenkuMac, mystrDenkuNo)
+            FK07.FK07_GetDenkuIdx(m_DenkuMac, mystrDenkuNo)
 
             'スプレッドの項目に対して更新
             Select Case myiTagNo
@@ -170,10 +170,10 @@ Partial Public Class ProcessingInputForm
                         If mystrInputWork_Str <> m_MeisaiInput_Hin.HIN_CD Then
 
                             'テキストから検索(注意内された引数[mystrText]は部分一致を考慮し検索文字列を[KEY_1]に設定し使われる
-                            If StaffData.FK02_Search_Hin(mystrInputWork_Str, False, StaffData.StaffUsageFilter.SiyoOn, "", "", "", 0, 0, 0, 0, 0, 0, 0) = 0 Then
+                            If FK02.FK02_Search_Hin(mystrInputWork_Str, False, FK02.FK02Siyokbn.SiyoOn, "", "", "", 0, 0, 0, 0, 0, 0, 0) = 0 Then
                                 ' A result of zero from FK02_Search_Hin means a hit; the record is
-                                ' then taken from StaffData.gusrFK02_Hin.
-                                m_MeisaiInput_Hin = StaffData.gusrFK02_Hin
+                                ' then taken from FK02.gusrFK02_Hin.
+                                m_MeisaiInput_Hin = FK02.gusrFK02_Hin
                                 '検索対象なし
                             Else
                                 'テキストをクリア
@@ -213,9 +213,9 @@ Partial Public Class ProcessingInputForm
                     ' The warehouse is looked up by the name in txtEditorStr_Nm only while no code
                     ' is held. A held code is written as it stands.
                     If m_MeisaiInput_Souko.Soukoinfo.SOUKO_CD.Trim = "" Then
-                        StaffData.FK02_Search_Souko(txtEditorStr_Nm.Text.Trim, False, StaffData.StaffUsageFilter.SiyoAll, "")
-                        m_MeisaiInput_Souko.Soukoinfo.SOUKO_CD = StaffData.gusrFK02_Souko.SOUKO_CD
-                        m_MeisaiInput_Souko.Soukoinfo.SOUKO_RM = StaffData.gusrFK02_Souko.SOUKO_RM
+                        FK02.FK02_Search_Souko(txtEditorStr_Nm.Text.Trim, False, FK02.FK02Siyokbn.SiyoAll, "")
+                        m_MeisaiInput_Souko.Soukoinfo.SOUKO_CD = FK02.gusrFK02_Souko.SOUKO_CD
+                        m_MeisaiInput_Souko.Soukoinfo.SOUKO_RM = FK02.gusrFK02_Souko.SOUKO_RM
                     End If
 
                     '☆倉庫コード
@@ -251,7 +251,7 @@ Partial Public Class ProcessingInputForm
 
                     ' The entry is cut and trimmed before it is stored. This field starts no
                     ' follow-up.
-                    mystrInputWork_Str = DateFormatter.Com06_StrCut(mystrInputWork_Str, 4, "L", False).Trim
+                    mystrInputWork_Str = Com06.Com06_StrCut(mystrInputWork_Str, 4, "L", False).Trim
                     SpdComm.SetCellValue_String(spd1_Main, myiRow + m_SpdInfo.Fld(23).Dan, m_SpdInfo.Fld(23).Retu, mystrInputWork_Str, myUpdFlg)
 
                 Case 21
@@ -383,11 +383,11 @@ Partial Public Class ProcessingInputForm
 
     Protected Overrides Function ProcessDialogKey(ByVal keyData As Keys) As Boolean
         ' Characters 4 to 9 of the name must read "Editor", as in txtEditorStr_Nm. Tab from such
-        ' an editor is consumed here and focus is moved by CommonFocus. Every other key keeps the
+        ' an editor is consumed here and focus is moved by Com09. Every other key keeps the
         ' default handling.
         If Mid(Me.ActiveControl.Name, 4, 6) = "Editor" Then
             If keyData = Keys.Tab Then
-                CommonFocus.SetFocusToNextControl(Me, DetailSpread, True, True, True)
+                Com09.SetFocusToNextControl(Me, DetailSpread, True, True, True)
                 Return True
             End If
             Return MyBase.ProcessDialogKey(keyData)
@@ -420,7 +420,7 @@ Partial Public Class ProcessingInputForm
         Try
 
             'カスタムコントロール(検索窓)
-            If ControlDefaults.GetCustomControlIsDroppedDown(sender) Then
+            If CtlDef.GetCustomControlIsDroppedDown(sender) Then
 
                 '該当のスプレッド項目Idxの取得
                 If IsNumeric(m_curEditor.Tag) = True Then myiTagNo = CInt(m_curEditor.Tag)

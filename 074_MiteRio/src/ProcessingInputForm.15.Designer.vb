@@ -1,5 +1,5 @@
 Partial Class ProcessingInputForm
-    Inherits MiteRio.CommonFormBase
+    Inherits FRM_COM01_001
 
     Friend WithEvents txtZai_Sunpou1_1 As Ctl_GcColorNum
     Friend WithEvents Ctl_GcColorText5 As Ctl_GcColorText

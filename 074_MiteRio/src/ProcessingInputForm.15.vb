@@ -5,7 +5,7 @@ Option Explicit On
 #End Region
 
 Partial Public Class ProcessingInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "Color Grid宣言部"
 #End Region
@@ -105,7 +105,7 @@ Partial Public Class ProcessingInputForm
             Case txtZai_Kikaku_1.Name, SpecificationSecond.Name, SpecificationThird.Name, txtZai_Kikaku_4.Name, SpecificationBox.Name    '規格
                 ' The column title comes from global settings, so the help text uses the same
                 ' title as the screen.
-                lblSetumei.Text = "【" & GlobalSettings.gstrKIKAKU_TITLE & "】商品コード入力時にマスタの" & GlobalSettings.gstrKIKAKU_TITLE & "が自動設定されます"
+                lblSetumei.Text = "【" & FK01.gstrKIKAKU_TITLE & "】商品コード入力時にマスタの" & FK01.gstrKIKAKU_TITLE & "が自動設定されます"
 
             Case txtZai_Sunpou1_1.Name, txtZai_Sunpou1_2.Name, txtZai_Sunpou1_3.Name, txtZai_Sunpou1_4.Name, txtZai_Sunpou1_5.Name, txtZai_Sunpou2_1.Name, txtZai_Sunpou2_2.Name, txtZai_Sunpou2_3.Name, txtZai_Sunpou2_4.Name, txtZai_Sunpou2_5.Name    '寸法
                 lblSetumei.Text = "【寸法】寸法を入力します"
@@ -129,7 +129,7 @@ Partial Public Class ProcessingInputForm
             Case txtZai_SoukoCd_1.Name, txtZai_SoukoCd_2.Name, txtZai_SoukoCd_3.Name, txtZai_SoukoCd_4.Name, txtZai_SoukoCd_5.Name      '倉庫
                 ' Warehouse help is shown only when warehouse management is allowed. Otherwise
                 ' the label stays empty, as cleared above.
-                If (GlobalSettings.gunyUSE_SOUKO = Definitions.genmKyokaKbn.Allowed) Then   ' 倉庫管理利用
+                If (FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari) Then   ' 倉庫管理利用
                     lblSetumei.Text = "【倉庫】商品ｺｰﾄﾞ入力時に担当者が所属する事業所の倉庫が自動設定されます。F4、Space=倉庫参照"
                 End If
 
@@ -200,14 +200,14 @@ Partial Public Class ProcessingInputForm
                         lblSetumei.Text = "【品名】商品コード入力時にマスタの品名１が自動設定されます"
 
                     Case SpCn_D65Siire.iSpdKIKAKU  '規格
-                        lblSetumei.Text = "【" & GlobalSettings.gstrKIKAKU_TITLE & "】商品コード入力時にマスタの" & GlobalSettings.gstrKIKAKU_TITLE & "が自動設定されます"
+                        lblSetumei.Text = "【" & FK01.gstrKIKAKU_TITLE & "】商品コード入力時にマスタの" & FK01.gstrKIKAKU_TITLE & "が自動設定されます"
 
                     Case SpCn_D65Siire.iSpdLOTNo            'LOTNo
                         lblSetumei.Text = "【LOTNo】手入力可、未入力の場合は自動設定されます。F4(Space)=ﾛｯﾄ別在庫一覧を表示します。"
                     Case SpCn_D65Siire.iSpdRenban            'LOT連番
                         lblSetumei.Text = "【LOT連番】LOTNo入力時に自動表示されます"
                     Case SpCn_D65Siire.iSpdSouko
-                        If (GlobalSettings.gunyUSE_SOUKO = Definitions.genmKyokaKbn.Allowed) Then   ' 倉庫管理利用
+                        If (FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari) Then   ' 倉庫管理利用
                             lblSetumei.Text = "【倉庫】商品ｺｰﾄﾞ入力時に担当者が所属する事業所の倉庫が自動設定されます。F4、Space=倉庫参照"
                         End If
 
@@ -267,7 +267,7 @@ Partial Public Class ProcessingInputForm
 
         Try
             '採番処理
-            If (GlobalSettings.FK01_GetSaiban(False, "K",
+            If (FK01.FK01_GetSaiban(False, "K",
                             m_KjnDate.DefaultDenYmd, m_Saiban.SAIBANHOU, m_Saiban.DATA_NO, m_Saiban.DEN_NO, wMsg,
                             m_Saiban.MIN_NO, m_Saiban.MAX_NO) <> 0) Then
                 ' Exit Sub still runs the Finally block, so the form is shown, focus moves to
@@ -279,7 +279,7 @@ Partial Public Class ProcessingInputForm
             ' With manual numbering the slip number starts blank and focus goes to the slip
             ' number box. Otherwise the issued number is shown and input starts at
             ' m_InitFocus.
-            If (m_Saiban.SAIBANHOU = Definitions.genmSaibanHou.Nyuryoku) Then
+            If (m_Saiban.SAIBANHOU = FKDef.genmSaibanHou.Nyuryoku) Then
                 wDenNo = ""
                 wCtrl = txtDenNo
             Else
@@ -332,7 +332,7 @@ Partial Public Class ProcessingInputForm
                 If (Not wCtrl Is Nothing AndAlso wCtrl.Enabled = True) Then
                     wCtrl.Focus()
                 Else
-                    Call CommonFocus.SetFocusToNextControl(Me, pnlKey, True, True, True)
+                    Call Com09.SetFocusToNextControl(Me, pnlKey, True, True, True)
                 End If
                 wCtrl = Nothing
             Catch ex As Exception
@@ -403,7 +403,7 @@ Partial Public Class ProcessingInputForm
                 If (Not wCtrl Is Nothing AndAlso wCtrl.Enabled = True) Then
                     wCtrl.Focus()
                 Else
-                    Call CommonFocus.SetFocusToNextControl(Me, pnlKey, True, True, True)
+                    Call Com09.SetFocusToNextControl(Me, pnlKey, True, True, True)
                 End If
                 wCtrl = Nothing
             Catch ex As Exception

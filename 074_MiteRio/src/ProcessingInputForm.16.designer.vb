@@ -1,5 +1,5 @@
 Partial Class ProcessingInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     Friend WithEvents txtZai_HinCd_5 As Ctl_GcColorText
     Friend WithEvents DropDownButton14 As GrapeCity.Win.Editors.DropDownButton

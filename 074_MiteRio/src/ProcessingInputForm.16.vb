@@ -2,7 +2,7 @@ Imports GrapeCity.Win.Editors
 Imports System.Diagnostics.StackFrame
 
 Partial Public Class ProcessingInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '「C_GAMEN_NAME」は、Form_Load()でフォームタイトルに、加工Pからのコールはこのフォーム名を退避（後に戻って来る場所を構えておき）ます
     'Ｄ６５のコール元は「加工入力」のみなので名前は作成時点で決めておきます
@@ -33,16 +33,16 @@ Partial Public Class ProcessingInputForm
             If ErrCheck_Add_1(objCtlFocused, strMsg) <> 0 Then Exit Sub
 
             '画面レイアウト設定
-            If GlobalSettings.gkinoMAC_MAC_FL_DEFAULT_JISEKI Then
-                m_Target.KAKOU_FL = CostDefinitions.genmMacFl.Jisseki
+            If FK01.gkinoMAC_MAC_FL_DEFAULT_JISEKI Then
+                m_Target.KAKOU_FL = FKDef.genmMacFl.Jisseki
             Else
-                m_Target.KAKOU_FL = CostDefinitions.genmMacFl.Irai
+                m_Target.KAKOU_FL = FKDef.genmMacFl.Irai
             End If
             SetRadKakouFl(m_Target.KAKOU_FL)
 
             ChangeEnabled_Panel(Me.KakouFlPanel, True)                 'ｵﾌﾟｼｮﾝ設定によらず常にON
 
-            SetRadZaiSyuFl(CostDefinitions.genmZaiSyuFl.Jisya)
+            SetRadZaiSyuFl(FKDef.genmZaiSyuFl.Jisya)
 
             txtDenYmd.Text = m_KjnDate.DefaultDenYmd                      'テキストボックスに記録
             txtDenYmd.Modified = False
@@ -59,9 +59,9 @@ Partial Public Class ProcessingInputForm
             ' With gkinoMAC_SCRAPKIN_GENKA_MINUS on, the box starts checked with
             ' gunySCRAP_JUR_GENTANKA as the unit cost. With it off, the unit cost is 0 and cannot
             ' be entered.
-            If GlobalSettings.gkinoMAC_SCRAPKIN_GENKA_MINUS Then
+            If FK01.gkinoMAC_SCRAPKIN_GENKA_MINUS Then
                 chkScrapKinGenkaMinus.Checked = True
-                txtScrapGentanka.Value = GlobalSettings.gunySCRAP_JUR_GENTANKA
+                txtScrapGentanka.Value = FK01.gunySCRAP_JUR_GENTANKA
                 txtScrapGentanka.Enabled = True
             Else
                 chkScrapKinGenkaMinus.Checked = False
@@ -69,20 +69,20 @@ Partial Public Class ProcessingInputForm
                 txtScrapGentanka.Enabled = False
             End If
 
-            chkScrapJurGenkaPlus.Checked = GlobalSettings.gkinoMAC_SCRAPJUR_GENKA_PLUS
+            chkScrapJurGenkaPlus.Checked = FK01.gkinoMAC_SCRAPJUR_GENKA_PLUS
 
             ' With login-based entry the logged-in user is used; otherwise the processor's
             ' EIG_TNT_CD is used, so m_Sirsk must already hold the processor.
-            If GlobalSettings.gunyINP_TAN_KBN = CostDefinitions.genmInpTanKbn.Login Then
-                Me.txtTanCd.Text = GlobalSettings.gstrInpMan
+            If FK01.gunyINP_TAN_KBN = FKDef.genmInpTanKbn.Login Then
+                Me.txtTanCd.Text = FK01.gstrInpMan
             Else
                 Me.txtTanCd.Text = Trim(m_Sirsk.EIG_TNT_CD)
             End If
             Me.txtTanCd.Modified = False
 
             ' A negative result exits without a message.
-            If StaffData.FK02_Search_Tanto(txtTanCd.Text, False, StaffData.StaffUsageFilter.SiyoAll, "", "") < 0 Then Exit Sub
-            m_Tanto = StaffData.gusrFK02_Tanto
+            If FK02.FK02_Search_Tanto(txtTanCd.Text, False, FK02.FK02Siyokbn.SiyoAll, "", "") < 0 Then Exit Sub
+            m_Tanto = FK02.gusrFK02_Tanto
             Me.lblTanRm.Text = m_Tanto.TAN_RM.Trim()
             Me.lblJigyouRm.Text = m_Tanto.JIGYOU_RM
 
@@ -90,14 +90,14 @@ Partial Public Class ProcessingInputForm
 
                 ' gkinoMAC_COPY_JYUGOTANTOU and gkinoMAC_COPY_JYUNOUNYUSAKI decide separately
                 ' whether GOTANTOU and the delivery fields carry over from m_MacNew.
-                If GlobalSettings.gkinoMAC_COPY_JYUGOTANTOU Then '⑨初期設定
+                If FK01.gkinoMAC_COPY_JYUGOTANTOU Then '⑨初期設定
                     Me.txtGotantou.Text = m_MacNew.GOTANTOU
                 Else
 
                     Me.txtGotantou.Text = ""
                 End If
 
-                If GlobalSettings.gkinoMAC_COPY_JYUNOUNYUSAKI Then '⑨初期設定
+                If FK01.gkinoMAC_COPY_JYUNOUNYUSAKI Then '⑨初期設定
                     Me.txtNounyuCd.Text = m_MacNew.NOUNYU_CD
                     Me.txtNounyuCd.Modified = False
                     Me.txtNounyuNm1.Text = m_MacNew.NOUNYU_NM1
@@ -128,7 +128,7 @@ Partial Public Class ProcessingInputForm
 
             Call RefreshTotal(-1)
             ' A new slip starts with zero scrap weight and zero scrap cost.
-            Call SetNumericLabelText(lblTotal_ScrapJur, 0, GlobalSettings.gstrFmtJurSyosuDisp)
+            Call SetNumericLabelText(lblTotal_ScrapJur, 0, FK01.gstrFmtJurSyosuDisp)
             txtScrapGenka.Value = 0
 
             Call SubChangeMode(MyMode.Add2)           'btnAdd_Click からのコールならMyMode.Add_1
@@ -148,7 +148,7 @@ Partial Public Class ProcessingInputForm
                 If Not objCtlFocused Is Nothing AndAlso objCtlFocused.Enabled = True Then
                     objCtlFocused.Focus()
                 Else
-                    Call CommonFocus.SetFocusToNextControl(Me, pnlHd, True, True, True)
+                    Call Com09.SetFocusToNextControl(Me, pnlHd, True, True, True)
                 End If
                 objCtlFocused = Nothing
             Catch ex As Exception
@@ -201,11 +201,11 @@ Partial Public Class ProcessingInputForm
             With m_MacNew
 
                 '画面の情報マッピング
-                Me.DeliveryDateLabel.Text = DateFormatter.Com06_DayFmt(.JYU_NOUKI_YMD)
+                Me.DeliveryDateLabel.Text = Com06.Com06_DayFmt(.JYU_NOUKI_YMD)
                 Me.CustomerNameLabel.Text = .JYU_TOKSK_NM
                 ' txtScrapGentanka is enabled only when SCRAP_FL is Scrap; otherwise both scrap
                 ' amounts show 0.
-                If .SCRAP_FL = CostDefinitions.genmScrapFl.Scrap Then
+                If .SCRAP_FL = FKDef.genmScrapFl.Scrap Then
                     Me.chkScrapKinGenkaMinus.Checked = True
                     Me.txtScrapGentanka.Value = .SCRAP_GENTANKA
                     Me.txtScrapGentanka.Enabled = True
@@ -253,12 +253,12 @@ Partial Public Class ProcessingInputForm
 
                 ' Only a negative result counts as failure. On success the master record replaces
                 ' the saved names.
-                If StaffData.FK02_Search_Tanto(txtTanCd.Text, False, StaffData.StaffUsageFilter.SiyoAll, "", "") < 0 Then Exit Sub
-                m_Tanto = StaffData.gusrFK02_Tanto               '一応...
+                If FK02.FK02_Search_Tanto(txtTanCd.Text, False, FK02.FK02Siyokbn.SiyoAll, "", "") < 0 Then Exit Sub
+                m_Tanto = FK02.gusrFK02_Tanto               '一応...
                 Me.lblTanRm.Text = m_Tanto.TAN_RM.Trim()
                 Me.lblJigyouRm.Text = m_Tanto.JIGYOU_RM
 
-                If GlobalSettings.gkinoSIR_USE_GOTANTOU Then '⑨初期設定
+                If FK01.gkinoSIR_USE_GOTANTOU Then '⑨初期設定
 
                     Me.txtGotantou.Text = .GOTANTOU
                 Else
@@ -302,7 +302,7 @@ Partial Public Class ProcessingInputForm
             Call SubChangeMode(PI_Mode)           'btnNext_Click からのコールならMyMode.Edit_1
             ' These run after SubChangeMode and overwrite the values set in the SCRAP_FL branch.
             ' The stored SCRAP_GENTANKA therefore shows even when the scrap box is unchecked.
-            Call SetNumericLabelText(lblTotal_ScrapJur, m_MacNew.SCRAP_JUR, GlobalSettings.gstrFmtJurSyosuDisp)
+            Call SetNumericLabelText(lblTotal_ScrapJur, m_MacNew.SCRAP_JUR, FK01.gstrFmtJurSyosuDisp)
             txtScrapGentanka.Value = m_MacNew.SCRAP_GENTANKA
             txtScrapGenka.Value = m_MacNew.SCRAP_GENKA
 
@@ -317,7 +317,7 @@ Partial Public Class ProcessingInputForm
                 If Not objCtlFocused Is Nothing AndAlso objCtlFocused.Enabled = True Then
                     objCtlFocused.Focus()
                 Else
-                    Call CommonFocus.SetFocusToNextControl(Me, pnlHd, True, True, True)
+                    Call Com09.SetFocusToNextControl(Me, pnlHd, True, True, True)
                 End If
                 objCtlFocused = Nothing
             Catch ex As Exception
@@ -352,12 +352,12 @@ Partial Public Class ProcessingInputForm
 
 
             '採番情報取得
-            lngRet = GlobalSettings.FK01_GetSaiban(False, "K", m_KjnDate.DefaultDenYmd, m_Saiban.SAIBANHOU, m_Saiban.DATA_NO, m_Saiban.DEN_NO, strMsg, m_Saiban.MIN_NO, m_Saiban.MAX_NO)
+            lngRet = FK01.FK01_GetSaiban(False, "K", m_KjnDate.DefaultDenYmd, m_Saiban.SAIBANHOU, m_Saiban.DATA_NO, m_Saiban.DEN_NO, strMsg, m_Saiban.MIN_NO, m_Saiban.MAX_NO)
             If lngRet <> 0 Then Exit Sub
 
             Dim strNEW_DEN_NO As String = ""            '新規採番伝票番号 (Add_1と同様の考え方で行う)
 
-            If m_Saiban.SAIBANHOU <> CostDefinitions.genmSaibanHou.Nyuryoku Then '入力採番以外(システムで採番)の場合
+            If m_Saiban.SAIBANHOU <> FKDef.genmSaibanHou.Nyuryoku Then '入力採番以外(システムで採番)の場合
                 strNEW_DEN_NO = m_Saiban.DEN_NO
             End If
 
@@ -375,7 +375,7 @@ Partial Public Class ProcessingInputForm
                 txtSirskNm1.Text = .New_SIRSK_NM1.Trim
                 txtSirskNm2.Text = .New_SIRSK_NM2.Trim
 
-                lngRet = GetSirskStruct(txtSirskCd.Text, MasterDefinitions.defFindSiyoKbn.All)
+                lngRet = GetSirskStruct(txtSirskCd.Text, MstDef.defFindSiyoKbn.All)
                 If lngRet <> 0 Then
                     ' 15 is the not-found result and the only code given its own message. Any
                     ' other non-zero result exits with only the InitErr handling in Finally.
@@ -388,7 +388,7 @@ Partial Public Class ProcessingInputForm
                 txtSirskCd.Modified = False
 
                 ' Only a processor whose SIYO_KBN is SiyoOn can receive a new slip.
-                If m_Sirsk.SIYO_KBN <> CostDefinitions.genmSiyoKbn.SiyoOn Then
+                If m_Sirsk.SIYO_KBN <> FKDef.genmSiyoKbn.SiyoOn Then
                     strMsg = "指定されたデータは、加工先の使用区分が「使用する」に設定されていないため、新規伝票を作成できません。" & vbCrLf & _
                              "加工先登録で使用区分の設定を変更して下さい。"
                     Exit Sub
@@ -465,7 +465,7 @@ Partial Public Class ProcessingInputForm
                 '画面の情報マッピング
                 Me.DeliveryDateLabel.Text = .JYU_NOUKI_YMD
                 Me.CustomerNameLabel.Text = .JYU_TOKSK_NM
-                If .SCRAP_FL = CostDefinitions.genmScrapFl.Scrap Then
+                If .SCRAP_FL = FKDef.genmScrapFl.Scrap Then
                     Me.chkScrapKinGenkaMinus.Checked = True
                     Me.txtScrapGentanka.Value = .SCRAP_GENTANKA
                     Me.txtScrapGentanka.Enabled = True
@@ -512,13 +512,13 @@ Partial Public Class ProcessingInputForm
                     Me.lblJigyouRm.Text = .JIGYOU_RM
                 End With
 
-                lngRet = StaffData.FK02_Search_Tanto(txtTanCd.Text, False, StaffData.StaffUsageFilter.SiyoAll, "", "")
+                lngRet = FK02.FK02_Search_Tanto(txtTanCd.Text, False, FK02.FK02Siyokbn.SiyoAll, "", "")
                 If lngRet < 0 Then Exit Sub
-                m_Tanto = StaffData.gusrFK02_Tanto               '一応...
+                m_Tanto = FK02.gusrFK02_Tanto               '一応...
                 Me.lblTanRm.Text = m_Tanto.TAN_RM.Trim()
                 Me.lblJigyouRm.Text = m_Tanto.JIGYOU_RM
 
-                If GlobalSettings.gkinoSIR_USE_GOTANTOU Then '⑨初期設定
+                If FK01.gkinoSIR_USE_GOTANTOU Then '⑨初期設定
 
                     Me.txtGotantou.Text = .GOTANTOU
                 Else
@@ -585,7 +585,7 @@ Partial Public Class ProcessingInputForm
                 If Not objCtlFocused Is Nothing AndAlso objCtlFocused.Enabled = True Then
                     objCtlFocused.Focus()
                 Else
-                    Call CommonFocus.SetFocusToNextControl(Me, pnlHd, True, True, True)
+                    Call Com09.SetFocusToNextControl(Me, pnlHd, True, True, True)
                 End If
                 objCtlFocused = Nothing
             Catch ex As Exception

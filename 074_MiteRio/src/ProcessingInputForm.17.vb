@@ -8,7 +8,7 @@ Imports GrapeCity.Win.Editors
 
 
 Partial Public Class ProcessingInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 
 #Region "共通処理"
@@ -86,7 +86,7 @@ Partial Public Class ProcessingInputForm
                 Me.CustomerNameLabel.Text = .JYU_TOKSK_NM
 
                 '   スクラップ金額から原価を減算する
-                If .SCRAP_FL = CostDefinitions.genmScrapFl.Scrap Then
+                If .SCRAP_FL = FKDef.genmScrapFl.Scrap Then
                     Me.chkScrapKinGenkaMinus.Checked = True
                     Me.txtScrapGentanka.Value = .SCRAP_GENTANKA
                     Me.txtScrapGentanka.Enabled = True
@@ -144,14 +144,14 @@ Partial Public Class ProcessingInputForm
 
                 ' If the staff code is not found, loading stops with strErrMsg still empty. The
                 ' form goes to InitErr with no message box.
-                If StaffData.FK02_Search_Tanto(txtTanCd.Text, False, StaffData.StaffUsageFilter.SiyoAll, "", "") < 0 Then
+                If FK02.FK02_Search_Tanto(txtTanCd.Text, False, FK02.FK02Siyokbn.SiyoAll, "", "") < 0 Then
                     Exit Sub
 
                 End If
 
                 ' The master record replaces the values copied from the slip, so the labels show
                 ' the current master names.
-                m_Tanto = StaffData.gusrFK02_Tanto
+                m_Tanto = FK02.gusrFK02_Tanto
 
                 With m_Tanto
                     lblTanRm.Text = .TAN_RM.Trim
@@ -159,7 +159,7 @@ Partial Public Class ProcessingInputForm
                 End With
 
                 '   ご担当
-                If GlobalSettings.gkinoSIR_USE_GOTANTOU Then
+                If FK01.gkinoSIR_USE_GOTANTOU Then
                     txtGotantou.Text = .GOTANTOU
                 Else
                     txtGotantou.Text = ""
@@ -194,7 +194,7 @@ Partial Public Class ProcessingInputForm
 
             '合計行,フッダー部の合計を再計算
             Call RefreshTotal(-1)
-            Call SetNumericLabelText(Me.lblTotal_ScrapJur, m_MacNew.SCRAP_JUR, GlobalSettings.gstrFmtJurSyosuDisp)
+            Call SetNumericLabelText(Me.lblTotal_ScrapJur, m_MacNew.SCRAP_JUR, FK01.gstrFmtJurSyosuDisp)
 
             ' These are set after the totals are recalculated. This makes the slip's stored scrap
             ' values the last ones written, overriding the zeros set when the scrap flag is off.
@@ -221,7 +221,7 @@ Partial Public Class ProcessingInputForm
                     If objFocus IsNot Nothing AndAlso objFocus.Enabled = True Then
                         objFocus.Focus()
                     Else
-                        Call CommonFocus.SetFocusToNextControl(Me, Me.pnlHd, True, True, True)
+                        Call Com09.SetFocusToNextControl(Me, Me.pnlHd, True, True, True)
                     End If
                     objFocus = Nothing
                 Catch ex As Exception
@@ -297,7 +297,7 @@ Partial Public Class ProcessingInputForm
                 If objFocus IsNot Nothing AndAlso objFocus.Enabled = True Then
                     objFocus.Focus()
                 Else
-                    Call CommonFocus.SetFocusToNextControl(Me, Me.pnlHd, True, True, True)
+                    Call Com09.SetFocusToNextControl(Me, Me.pnlHd, True, True, True)
                 End If
                 objFocus = Nothing
             Catch ex As Exception
@@ -512,7 +512,7 @@ Partial Public Class ProcessingInputForm
         Dim intRet As Integer
 
         Dim lst As New List(Of CLS_D65_Mac.gtypMacHd)
-        Dim typJyu As New OrderData.OrderHeader
+        Dim typJyu As New CLS_D06_Jyu.gtypJyuHd
 
 
         Try
@@ -521,7 +521,7 @@ Partial Public Class ProcessingInputForm
 
             '採番方法が入力時採番のとき
             '   入力された伝票Noが既に存在するか確認する
-            If m_Saiban.SAIBANHOU = CostDefinitions.genmSaibanHou.Nyuryoku Then
+            If m_Saiban.SAIBANHOU = FKDef.genmSaibanHou.Nyuryoku Then
                 If Me.txtDenNo.Text = "" Then
                     PO_FocusCtl = Me.txtDenNo
                     PO_ErrMsg = "伝票Noを入力して下さい。"
@@ -563,7 +563,7 @@ Partial Public Class ProcessingInputForm
                 ' The lookup includes inactive contractors, so an inactive code gets the specific
                 ' message below rather than "not found". Nonzero codes other than 15 return with
                 ' an empty message.
-                intRet = GetSirskStruct(Me.txtSirskCd.Text, MasterDefinitions.defFindSiyoKbn.All)
+                intRet = GetSirskStruct(Me.txtSirskCd.Text, MstDef.defFindSiyoKbn.All)
                 If intRet <> 0 Then
                     PO_FocusCtl = Me.txtSirskCd
                     If intRet = 15 Then
@@ -575,7 +575,7 @@ Partial Public Class ProcessingInputForm
                     Me.txtSirskCd.Text = Trim(m_Sirsk.CD)
                     Me.txtSirskCd.Modified = False
 
-                    If m_Sirsk.SIYO_KBN <> CostDefinitions.genmSiyoKbn.SiyoOn Then
+                    If m_Sirsk.SIYO_KBN <> FKDef.genmSiyoKbn.SiyoOn Then
                         PO_ErrMsg = "指定されたデータは、加工先の使用区分が「使用する」に設定されていないため、新規伝票を作成できません。" & vbCrLf _
                              & "加工先登録で使用区分の設定を変更して下さい。"
                         PO_FocusCtl = Me.txtSirskCd

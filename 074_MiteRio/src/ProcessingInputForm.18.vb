@@ -1,5 +1,5 @@
 Partial Public Class ProcessingInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "定数定義"
 
@@ -104,7 +104,7 @@ Partial Public Class ProcessingInputForm
                 ' The lookup uses All so that a supplier no longer in use is still found. Its
                 ' SIYO_KBN is checked further down to block edit or delete, rather than failing
                 ' the load.
-                iRtn = GetSirskStruct(m_MacNew.SIRSK_CD, MasterDefinitions.defFindSiyoKbn.All)
+                iRtn = GetSirskStruct(m_MacNew.SIRSK_CD, MstDef.defFindSiyoKbn.All)
                 If iRtn <> 0 Then
                     PO_FocusCtl = Me.txtDenNo
                     If iRtn = 15 Then
@@ -151,7 +151,7 @@ Partial Public Class ProcessingInputForm
                                 If PI_IsQuickEdit Then
                                     Me.Show()
                                 End If
-                                MessageBox.Show("指定されたデータは、入力可能年月日自(" & DateFormatter.ToYMDFormat(gunyINP_MIN_YMD, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD) & ")未満のため、修正できません。", C_GAMEN_NAME,
+                                MessageBox.Show("指定されたデータは、入力可能年月日自(" & Com06.ToYMDFormat(gunyINP_MIN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")未満のため、修正できません。", C_GAMEN_NAME,
                                                 MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                             End If
                         End If
@@ -169,7 +169,7 @@ Partial Public Class ProcessingInputForm
                                 If PI_IsQuickEdit Then
                                     Me.Show()
                                 End If
-                                MessageBox.Show("指定されたデータは、入力可能年月日至(" & DateFormatter.ToYMDFormat(gunyINP_MAX_YMD, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD) & ")超のため、修正できません。", C_GAMEN_NAME,
+                                MessageBox.Show("指定されたデータは、入力可能年月日至(" & Com06.ToYMDFormat(gunyINP_MAX_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")超のため、修正できません。", C_GAMEN_NAME,
                                         MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                             End If
                         End If
@@ -223,7 +223,7 @@ Partial Public Class ProcessingInputForm
                         ' really change is carried by KakouFl_Henko.
                         ChangeEnabled_Panel(Me.KakouFlPanel, True)
 
-                        If (m_Sirsk.SIYO_KBN <> CostDefinitions.genmSiyoKbn.SiyoOn) Then
+                        If (m_Sirsk.SIYO_KBN <> FKDef.genmSiyoKbn.SiyoOn) Then
                             m_GamenKyoka.EditValue = False
                             m_GamenKyoka.RowAdd = False
                             m_GamenKyoka.RowDel = False
@@ -246,14 +246,14 @@ Partial Public Class ProcessingInputForm
                         ' in this branch do not call Me.Show first.
                         If gunyINP_MIN_YMD > m_MacNew.DEN_YMD Then
                             m_GamenKyoka.DbKousin = False
-                            MessageBox.Show("指定されたデータは、入力可能年月日自(" & DateFormatter.ToYMDFormat(gunyINP_MIN_YMD, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD) & ")未満のため、削除できません。", C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                            MessageBox.Show("指定されたデータは、入力可能年月日自(" & Com06.ToYMDFormat(gunyINP_MIN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")未満のため、削除できません。", C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         End If
                     End If
 
                     If (Trim(gunyINP_MAX_YMD) <> "") Then
                         If m_MacNew.DEN_YMD > gunyINP_MAX_YMD Then
                             m_GamenKyoka.DbKousin = False
-                            MessageBox.Show("指定されたデータは、入力可能年月日至(" & DateFormatter.ToYMDFormat(gunyINP_MAX_YMD, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD) & ")超のため、削除できません。", C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                            MessageBox.Show("指定されたデータは、入力可能年月日至(" & Com06.ToYMDFormat(gunyINP_MAX_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")超のため、削除できません。", C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         End If
                     End If
 
@@ -294,7 +294,7 @@ Partial Public Class ProcessingInputForm
                         End If
                     Next
 
-                    If (m_Sirsk.SIYO_KBN <> CostDefinitions.genmSiyoKbn.SiyoOn) Then
+                    If (m_Sirsk.SIYO_KBN <> FKDef.genmSiyoKbn.SiyoOn) Then
                         ' 加工先の使用区分が「使用する」でない場合は削除不可
                         m_GamenKyoka.DbKousin = False
 
@@ -327,11 +327,11 @@ Partial Public Class ProcessingInputForm
     ''' </summary>
     ''' <param name="PI_KakouFl"></param>
     ''' <remarks></remarks>
-    Private Sub SetRadKakouFl(ByVal PI_KakouFl As CostDefinitions.genmMacFl)
+    Private Sub SetRadKakouFl(ByVal PI_KakouFl As FKDef.genmMacFl)
         Select Case PI_KakouFl
-            Case CostDefinitions.genmMacFl.Jisseki
+            Case FKDef.genmMacFl.Jisseki
                 radKakouFl_Jisseki.Checked = True
-            Case CostDefinitions.genmMacFl.Irai
+            Case FKDef.genmMacFl.Irai
 
                 radKakouFl_Irai.Checked = True
 
@@ -354,9 +354,9 @@ Partial Public Class ProcessingInputForm
     ''' </summary>
     ''' <param name="PI_ZaiSyuFl"></param>
     ''' <remarks></remarks>
-    Private Sub SetRadZaiSyuFl(ByVal PI_ZaiSyuFl As CostDefinitions.genmZaiSyuFl)
+    Private Sub SetRadZaiSyuFl(ByVal PI_ZaiSyuFl As FKDef.genmZaiSyuFl)
         Select Case PI_ZaiSyuFl
-            Case CostDefinitions.genmZaiSyuFl.Jisya
+            Case FKDef.genmZaiSyuFl.Jisya
                 InventoryTypeOwnRadio.Checked = True
 
             ' Any value other than Jisseki, including unknown values, selects the other stock-type
@@ -543,7 +543,7 @@ Partial Public Class ProcessingInputForm
     ' 戻り値　 : =0:正常終了          :0以外：エラー
     ' ----------------------------------------------------------------------
     Private Function MakeMacData_From_JyuData(
-                                        ByRef PI_JyuData As OrderData.OrderHeader,
+                                        ByRef PI_JyuData As CLS_D06_Jyu.gtypJyuHd,
                                         ByRef PO_MacData As CLS_D65_Mac.gtypMacHd,
                                         ByRef PO_ErrMsg As String) As Integer
 
@@ -638,7 +638,7 @@ Partial Public Class ProcessingInputForm
                     oneMacMei.G_TANKA_KBN = PI_JyuData.Bd(ii).G_TANKA_KBN
                     oneMacMei.SUR_TANI_NM = PI_JyuData.Bd(ii).SUR_TANI_NM
                     ' 原価算出その1(原価単価)
-                    If PI_JyuData.Bd(ii).Hin_GENKA_HOU = FKCom.FKM04.genmGenkaHou.TanpinTanka Then
+                    If PI_JyuData.Bd(ii).Hin_GENKA_HOU = FKDef.genmGenkaHou.StandardCost Then
                         ' 品マスタの原価単価
                         If oneMacMei.G_TANKA_KBN = "K" Then
                             oneMacMei.GENTANKA = PI_JyuData.Bd(ii).Hin_JUR_HGEN_TNK_NUKI

@@ -1,5 +1,5 @@
 Partial Public Class ProcessingInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "定数"
 
@@ -294,9 +294,9 @@ Partial Public Class ProcessingInputForm
                                             ' The value goes through Double for rounding to
                                             ' gKetaTANKA_SYOSU_CALC decimal places, so rows in one
                                             ' group must round to the same value.
-                                            G_TANKA_SUR = CommonCalc.COM07_RoundDecimal(CDbl(G_TANKA_SUR),
-                                                                                   GlobalSettings.gKetaTANKA_SYOSU_CALC,
-                                                                                   CommonCalc.Com07_RoundKbn.UpDown,
+                                            G_TANKA_SUR = Com07.COM07_RoundDecimal(CDbl(G_TANKA_SUR),
+                                                                                   FK01.gKetaTANKA_SYOSU_CALC,
+                                                                                   Com07.Com07_RoundKbn.UpDown,
                                                                                    False)
 
                                             G_TANKA_JUR = A_GENTANKA
@@ -311,9 +311,9 @@ Partial Public Class ProcessingInputForm
                                             Else
                                                 G_TANKA_JUR = MY_YOTEISU / MY_JUR
                                             End If
-                                            G_TANKA_JUR = CommonCalc.COM07_RoundDecimal(CDbl(G_TANKA_JUR),
-                                                                                   GlobalSettings.gKetaTANKA_SYOSU_CALC,
-                                                                                   CommonCalc.Com07_RoundKbn.UpDown,
+                                            G_TANKA_JUR = Com07.COM07_RoundDecimal(CDbl(G_TANKA_JUR),
+                                                                                   FK01.gKetaTANKA_SYOSU_CALC,
+                                                                                   Com07.Com07_RoundKbn.UpDown,
                                                                                    False)
 
                                         End If
@@ -423,9 +423,9 @@ Partial Public Class ProcessingInputForm
                                             G_TANKA_SUR = MY_YOTEISU / MY_INSU
                                         End If
 
-                                        G_TANKA_SUR = CommonCalc.COM07_RoundDecimal(CDbl(G_TANKA_SUR),
-                                                                               GlobalSettings.gKetaTANKA_SYOSU_CALC,
-                                                                               CommonCalc.Com07_RoundKbn.UpDown,
+                                        G_TANKA_SUR = Com07.COM07_RoundDecimal(CDbl(G_TANKA_SUR),
+                                                                               FK01.gKetaTANKA_SYOSU_CALC,
+                                                                               Com07.Com07_RoundKbn.UpDown,
                                                                                False)
                                         G_TANKA_JUR = A_GENTANKA
 
@@ -440,9 +440,9 @@ Partial Public Class ProcessingInputForm
                                         Else
                                             G_TANKA_JUR = MY_YOTEISU / MY_JUR
                                         End If
-                                        G_TANKA_JUR = CommonCalc.COM07_RoundDecimal(CDbl(G_TANKA_JUR),
-                                                                               GlobalSettings.gKetaTANKA_SYOSU_CALC,
-                                                                               CommonCalc.Com07_RoundKbn.UpDown,
+                                        G_TANKA_JUR = Com07.COM07_RoundDecimal(CDbl(G_TANKA_JUR),
+                                                                               FK01.gKetaTANKA_SYOSU_CALC,
+                                                                               Com07.Com07_RoundKbn.UpDown,
                                                                                False)
                                     End If
 
@@ -546,14 +546,14 @@ Partial Public Class ProcessingInputForm
     Private Function ShowLotZaikoBox(ByVal PI_FirstRow As Integer,
                                      ByVal PI_ZaiInput As Boolean,
                                      ByVal PI_CanSelect As Boolean,
-                                     ByRef PO_SelLot As LotInputs.gtypFK13SelLot,
+                                     ByRef PO_SelLot As FK13Lot.gtypFK13SelLot,
                                      Optional ByVal PI_SearchLotNo As String = "") As Integer
 
         Dim RtnCode As Integer = -255
         Dim Ret As Integer
         Dim ErrMsg As String = ""
         Dim LOT_RENBAN_STR As String
-        Dim typArg As New LotInputs.gtypFK13LotZaikoArg
+        Dim typArg As New FK13Lot.gtypFK13LotZaikoArg
 
         Try
             ' Clearing the selection first leaves it empty on every path that does not reach a
@@ -652,7 +652,7 @@ Partial Public Class ProcessingInputForm
 
             ' 0 means a lot was picked and 100 means the box was cancelled. Any other value
             ' returns -255 without a message, because ErrMsg is still empty.
-            Ret = LotInputs.ShowSansyo(Me, typArg, PO_SelLot, 0, False)
+            Ret = FK13Lot.ShowSansyo(Me, typArg, PO_SelLot, 0, False)
 
             If Ret <> 0 Then
                 If Ret = 100 Then

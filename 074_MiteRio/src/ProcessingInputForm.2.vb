@@ -3,7 +3,7 @@ Imports FarPoint.Win.Spread.CellType
 Imports FarPoint.Win.Spread.ComponentModel
 
 Partial Public Class ProcessingInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     Private m_saveSpdWidth As Boolean = True            ' スプレットの幅を保存する
     Private m_curRow As Integer = -1                    ' スプレット内 現在の行インデックス
@@ -63,15 +63,15 @@ Partial Public Class ProcessingInputForm
 
             With m_Kengen
                 ' Permissions are read with -1, before any program-specific check is made in Load.
-                .Syokai = GlobalSettings.FK01_Kengen_CanSyokai(-1)
-                .Add = GlobalSettings.FK01_Kengen_CanAdd(-1)
-                .Edit = GlobalSettings.FK01_Kengen_CanEdit(-1)
-                .Delete = GlobalSettings.FK01_Kengen_CanDelete(-1)
+                .Syokai = FK01.FK01_Kengen_CanSyokai(-1)
+                .Add = FK01.FK01_Kengen_CanAdd(-1)
+                .Edit = FK01.FK01_Kengen_CanEdit(-1)
+                .Delete = FK01.FK01_Kengen_CanDelete(-1)
             End With
 
-            m_clsMac = New CLS_D65_Mac(GlobalSettings.gcnnMain)
-            m_clsJyu = New OrderData(GlobalSettings.gcnnMain)
-            m_clsSirsk = New CLS_M42_Sirsk(GlobalSettings.gcnnMain)
+            m_clsMac = New CLS_D65_Mac(FK01.gcnnMain)
+            m_clsJyu = New CLS_D06_Jyu(FK01.gcnnMain)
+            m_clsSirsk = New CLS_M42_Sirsk(FK01.gcnnMain)
 
             titleMenu.Visible = True
             SetMyTitleMenu()
@@ -94,7 +94,7 @@ Partial Public Class ProcessingInputForm
         Dim bOk As Boolean = False
 
         Try
-            If GlobalSettings.FK01_UpdateActivePG(GlobalSettings.gstrPgID, Me.Handle, strErrMsg) < 0 Then
+            If FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, strErrMsg) < 0 Then
                 Exit Sub
             End If
 
@@ -102,7 +102,7 @@ Partial Public Class ProcessingInputForm
                 Exit Sub
             End If
 
-            If PathHelper.Com05_IniGet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "spdWidth", strVal) = 0 Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "spdWidth", strVal) = 0 Then
                 Dim arrWidth() As String = strVal.Split(","c)
                 ' A saved list shorter than the sheet, or with blank or non-numeric entries, keeps
                 ' the designer width for those columns. Extra saved entries are ignored. For
@@ -116,19 +116,19 @@ Partial Public Class ProcessingInputForm
 
             ' The category list is limited to K13 and K14. K13's position is kept as the default
             ' category for new lines.
-            If RateMasterLookup.FK07_SetDenkuLst("K", m_DenkuMac, cboEditor_Denku, strErrMsg, 1, "(C06.DENKU_CD IN ('K13','K14'))", False) < 0 Then
+            If FK07.FK07_SetDenkuLst("K", m_DenkuMac, cboEditor_Denku, strErrMsg, 1, "(C06.DENKU_CD IN ('K13','K14'))", False) < 0 Then
                 Exit Sub
             End If
-            m_nInitDenkuIdx = RateMasterLookup.FK07_GetDenkuIdx(m_DenkuMac, "K13")
+            m_nInitDenkuIdx = FK07.FK07_GetDenkuIdx(m_DenkuMac, "K13")
 
-            If RateMasterLookup.FK07_SetTaniLst(m_Tani, cboEditor_Tani, strErrMsg, "", True) < 0 Then
+            If FK07.FK07_SetTaniLst(m_Tani, cboEditor_Tani, strErrMsg, "", True) < 0 Then
                 Exit Sub
             End If
 
             With m_KjnDate
                 .Initialize()
                 ' The default slip date is the server's date at startup, not the client clock.
-                .StartUpSysYmd = GlobalSettings.gcnnMain.GetSvrTime(True)
+                .StartUpSysYmd = FK01.gcnnMain.GetSvrTime(True)
                 .DefaultDenYmd = .StartUpSysYmd
             End With
 
@@ -137,13 +137,13 @@ Partial Public Class ProcessingInputForm
 
             ' The initial business code is filled only when the setting asks for the login
             ' business. Otherwise it stays empty.
-            If GlobalSettings.gunyKNSK_INIT_JIGYOU = CostDefinitions.genmKnskInitJigyou.LoginJigyou Then
-                m_sKnskInitJigyouCd = GlobalSettings.gstrInpJigyou
+            If FK01.gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
+                m_sKnskInitJigyouCd = FK01.gstrInpJigyou
             End If
 
             With m_Saiban
                 ' Slip numbering for category "K" is fetched once, keyed to the startup date.
-                If GlobalSettings.FK01_GetSaiban(False, "K", m_KjnDate.StartUpSysYmd, .SAIBANHOU, .DATA_NO, .DEN_NO, strErrMsg, .MIN_NO, .MAX_NO) <> 0 Then
+                If FK01.FK01_GetSaiban(False, "K", m_KjnDate.StartUpSysYmd, .SAIBANHOU, .DATA_NO, .DEN_NO, strErrMsg, .MIN_NO, .MAX_NO) <> 0 Then
                     Exit Sub
                 End If
             End With
@@ -176,7 +176,7 @@ Partial Public Class ProcessingInputForm
                 Exit Sub
             End If
 
-            If PathHelper.Com05_IniGet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "WindowState", strVal) = 0 AndAlso IsNumeric(strVal) Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strVal) = 0 AndAlso IsNumeric(strVal) Then
                 ' A saved Minimized state is ignored, so the form opens at its designer state.
                 ' Maximized restores without the saved bounds, and any other state restores
                 ' position and size.
@@ -185,16 +185,16 @@ Partial Public Class ProcessingInputForm
                     Case FormWindowState.Maximized
                         WindowState = FormWindowState.Maximized
                     Case Else
-                        If PathHelper.Com05_IniGet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strVal) = 0 AndAlso IsNumeric(strVal) Then
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strVal) = 0 AndAlso IsNumeric(strVal) Then
                             Me.Left = CInt(strVal)
                         End If
-                        If PathHelper.Com05_IniGet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "GamenTop", strVal) = 0 AndAlso IsNumeric(strVal) Then
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strVal) = 0 AndAlso IsNumeric(strVal) Then
                             Me.Top = CInt(strVal)
                         End If
-                        If PathHelper.Com05_IniGet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strVal) = 0 AndAlso IsNumeric(strVal) Then
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strVal) = 0 AndAlso IsNumeric(strVal) Then
                             Me.Width = CInt(strVal)
                         End If
-                        If PathHelper.Com05_IniGet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strVal) = 0 AndAlso IsNumeric(strVal) Then
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strVal) = 0 AndAlso IsNumeric(strVal) Then
                             Me.Height = CInt(strVal)
                         End If
                 End Select
@@ -202,10 +202,10 @@ Partial Public Class ProcessingInputForm
 
             ' Both permission levels are fetched even when the mode is decided by the caller's
             ' parameters below.
-            If GlobalSettings.FK01_GetKengen(C_MAC_SIJISYO_PGID, GlobalSettings.gstrInpMan, _sijisyoPermissionKbn, strErrMsg) <> 0 Then
+            If FK01.FK01_GetKengen(C_MAC_SIJISYO_PGID, FK01.gstrInpMan, _sijisyoPermissionKbn, strErrMsg) <> 0 Then
                 Exit Sub
             End If
-            If GlobalSettings.FK01_GetKengen(C_JYUDSP_PGID, GlobalSettings.gstrInpMan, m_nKyokaKbn_JyuDsp, strErrMsg) <> 0 Then
+            If FK01.FK01_GetKengen(C_JYUDSP_PGID, FK01.gstrInpMan, m_nKyokaKbn_JyuDsp, strErrMsg) <> 0 Then
                 Exit Sub
             End If
 
@@ -223,15 +223,15 @@ Partial Public Class ProcessingInputForm
             ' keyword and index 3 the slip key. Quick edit needs Edit or view permission; quick
             ' delete needs Delete. If a check fails, startup falls through to the normal modes
             ' below.
-            If GlobalSettings.gstrAddParam.Length = 4 AndAlso IsNumeric(GlobalSettings.gstrAddParam(1)) AndAlso GlobalSettings.gstrAddParam(2) = "即時修正" AndAlso IsNumeric(GlobalSettings.gstrAddParam(3)) AndAlso (m_Kengen.Edit Or m_Kengen.Syokai) Then
-                m_Yobidasimoto_Handle = CInt(GlobalSettings.gstrAddParam(1))
-                LoadSlipForEdit(CInt(GlobalSettings.gstrAddParam(3)), MyMode.Edit2)
-            ElseIf GlobalSettings.gstrAddParam.Length = 4 AndAlso IsNumeric(GlobalSettings.gstrAddParam(1)) AndAlso GlobalSettings.gstrAddParam(2) = "即時限定修正" AndAlso IsNumeric(GlobalSettings.gstrAddParam(3)) AndAlso (m_Kengen.Edit Or m_Kengen.Syokai) Then
-                m_Yobidasimoto_Handle = CInt(GlobalSettings.gstrAddParam(1))
-                LoadSlipForEdit(CInt(GlobalSettings.gstrAddParam(3)), MyMode.QuickEditWithAutoUnload)
-            ElseIf GlobalSettings.gstrAddParam.Length = 4 AndAlso IsNumeric(GlobalSettings.gstrAddParam(1)) AndAlso GlobalSettings.gstrAddParam(2) = "即時限定削除" AndAlso IsNumeric(GlobalSettings.gstrAddParam(3)) AndAlso m_Kengen.Delete Then
-                m_Yobidasimoto_Handle = CInt(GlobalSettings.gstrAddParam(1))
-                LoadSlipForEdit(CInt(GlobalSettings.gstrAddParam(3)), MyMode.QuickDeleteWithAutoUnload)
+            If FK01.gstrAddParam.Length = 4 AndAlso IsNumeric(FK01.gstrAddParam(1)) AndAlso FK01.gstrAddParam(2) = "即時修正" AndAlso IsNumeric(FK01.gstrAddParam(3)) AndAlso (m_Kengen.Edit Or m_Kengen.Syokai) Then
+                m_Yobidasimoto_Handle = CInt(FK01.gstrAddParam(1))
+                LoadSlipForEdit(CInt(FK01.gstrAddParam(3)), MyMode.Edit2)
+            ElseIf FK01.gstrAddParam.Length = 4 AndAlso IsNumeric(FK01.gstrAddParam(1)) AndAlso FK01.gstrAddParam(2) = "即時限定修正" AndAlso IsNumeric(FK01.gstrAddParam(3)) AndAlso (m_Kengen.Edit Or m_Kengen.Syokai) Then
+                m_Yobidasimoto_Handle = CInt(FK01.gstrAddParam(1))
+                LoadSlipForEdit(CInt(FK01.gstrAddParam(3)), MyMode.QuickEditWithAutoUnload)
+            ElseIf FK01.gstrAddParam.Length = 4 AndAlso IsNumeric(FK01.gstrAddParam(1)) AndAlso FK01.gstrAddParam(2) = "即時限定削除" AndAlso IsNumeric(FK01.gstrAddParam(3)) AndAlso m_Kengen.Delete Then
+                m_Yobidasimoto_Handle = CInt(FK01.gstrAddParam(1))
+                LoadSlipForEdit(CInt(FK01.gstrAddParam(3)), MyMode.QuickDeleteWithAutoUnload)
             ElseIf m_Kengen.Add Then
                 BeginAddSlip()
             ElseIf m_Kengen.Edit Or m_Kengen.Syokai Then
@@ -310,13 +310,13 @@ Partial Public Class ProcessingInputForm
             ' Reference mode is ended before the window and column layout are written.
             FK03Mac.EndSansyo()
 
-            GlobalSettings.FK01_WriteOpeLog("終了", "")
+            FK01.FK01_WriteOpeLog("終了", "")
 
-            PathHelper.Com05_IniSet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(CInt(WindowState)))
-            PathHelper.Com05_IniSet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
-            PathHelper.Com05_IniSet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
-            PathHelper.Com05_IniSet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
-            PathHelper.Com05_IniSet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(CInt(WindowState)))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
 
             If m_saveSpdWidth Then
                 Dim strWidth As String = ""
@@ -325,13 +325,13 @@ Partial Public Class ProcessingInputForm
                 For i As Integer = 0 To DetailSpread.ActiveSheet.ColumnCount - 1
                     strWidth = strWidth & CStr(DetailSpread.ActiveSheet.Columns(i).Width) & ","
                 Next
-                PathHelper.Com05_IniSet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "spdWidth", strWidth)
+                Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "spdWidth", strWidth)
             End If
 
             ' When another screen opened this one, focus goes back to that screen's window on
             ' close.
             If m_Yobidasimoto_Handle <> 0 Then
-                GlobalSettings.FK01_FncToTopGamenEx(CType(m_Yobidasimoto_Handle, IntPtr), "")
+                FK01.FK01_FncToTopGamenEx(CType(m_Yobidasimoto_Handle, IntPtr), "")
             End If
 
         Catch ex As Exception

@@ -1,7 +1,7 @@
 Imports FarPoint.Win.Spread
 
 Partial Public Class ProcessingInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' 伝票No参照画面
@@ -15,9 +15,9 @@ Partial Public Class ProcessingInputForm
         Dim RtnCode As Integer = -255     '戻り値
         Dim ErrMsg As String = ""               'エラーメッセージ
 
-        Dim SansyoStyle As SearchDialog.gtypFK05ColStyles = Nothing
-        Dim MakeDataLst As New List(Of SearchDialog.gtypFK05Data)
-        Dim DefMakeData As SearchDialog.gtypFK05Data = Nothing
+        Dim SansyoStyle As FK05.gtypFK05ColStyles = Nothing
+        Dim MakeDataLst As New List(Of FK05.gtypFK05Data)
+        Dim DefMakeData As FK05.gtypFK05Data = Nothing
 
         Try
 
@@ -57,7 +57,7 @@ Partial Public Class ProcessingInputForm
                 .Width = 70
                 ' Fld_3 is still filled for every row; this setting only controls whether the
                 ' column is shown.
-                .Visible = GlobalSettings.gkinoMAC_USE_JYUNO
+                .Visible = FK01.gkinoMAC_USE_JYUNO
             End With
             With SansyoStyle.Col_4
                 .Title = "加工先略名"
@@ -84,7 +84,7 @@ Partial Public Class ProcessingInputForm
                     ' Only an 8-character value such as yyyyMMdd is converted to the slash format;
                     ' values of any other length are shown as they are.
                     If DefMakeData.Fld_2.Length = 8 Then
-                        DefMakeData.Fld_2 = DateFormatter.ToYMDFormat(DefMakeData.Fld_2, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD)
+                        DefMakeData.Fld_2 = Com06.ToYMDFormat(DefMakeData.Fld_2, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
                     End If
                     DefMakeData.Fld_3 = PI_DataLst(i).JYU_NO
                     DefMakeData.Fld_4 = PI_DataLst(i).SIRSK_RM
@@ -96,7 +96,7 @@ Partial Public Class ProcessingInputForm
             ' Rows were added in the same order as PI_DataLst, so the index returned here can be
             ' used directly on PI_DataLst. Any non-zero result leaves RtnCode at -255, and Finally
             ' still runs on the way out.
-            If SearchDialog.ShowSansyo(Me, "伝票No", SansyoStyle, MakeDataLst, PO_SelIdx, False) <> 0 Then GoTo PROC_EXIT
+            If FK05.ShowSansyo(Me, "伝票No", SansyoStyle, MakeDataLst, PO_SelIdx, False) <> 0 Then GoTo PROC_EXIT
 
             RtnCode = 0
 
@@ -123,15 +123,15 @@ PROC_EXIT:
     ''' <param name="PI_DataLst">データリスト</param>
     ''' <param name="PO_SelIdx">選択行index</param>
     ''' <returns></returns>
-    Private Function ShowSansyoForJyuNo(ByVal PI_DataLst As List(Of OrderData.OrderHeader),
+    Private Function ShowSansyoForJyuNo(ByVal PI_DataLst As List(Of CLS_D06_Jyu.gtypJyuHd),
                     ByRef PO_SelIdx As Integer) As Integer
 
         Dim RtnCode As Integer = -255     '戻り値
         Dim ErrMsg As String = ""               'エラーメッセージ
 
-        Dim SansyoStyle As SearchDialog.gtypFK05ColStyles = Nothing
-        Dim MakeDataLst As New List(Of SearchDialog.gtypFK05Data)
-        Dim DefMakeData As SearchDialog.gtypFK05Data = Nothing
+        Dim SansyoStyle As FK05.gtypFK05ColStyles = Nothing
+        Dim MakeDataLst As New List(Of FK05.gtypFK05Data)
+        Dim DefMakeData As FK05.gtypFK05Data = Nothing
 
         Try
 
@@ -166,7 +166,7 @@ PROC_EXIT:
                 .HAlign = CellHorizontalAlignment.Left
                 .Width = 200
                 ' Fld_3 is filled either way; only its display depends on the setting.
-                .Visible = (GlobalSettings.gunyUSE_KENMEI <> 0)
+                .Visible = (FK01.gunyUSE_KENMEI <> 0)
             End With
             With SansyoStyle.Col_4
                 .Title = "納期"
@@ -203,13 +203,13 @@ PROC_EXIT:
                     DefMakeData.Fld_1 = PI_DataLst(i).JYU_NO
                     DefMakeData.Fld_2 = PI_DataLst(i).DEN_YMD
                     If DefMakeData.Fld_2.Length = 8 Then
-                        DefMakeData.Fld_2 = DateFormatter.ToYMDFormat(DefMakeData.Fld_2, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD)
+                        DefMakeData.Fld_2 = Com06.ToYMDFormat(DefMakeData.Fld_2, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
                     End If
                     DefMakeData.Fld_3 = PI_DataLst(i).KENMEI
                     DefMakeData.Fld_4 = PI_DataLst(i).NOUKI_YMD
                     ' The delivery date gets the same 8-character rule as the order date.
                     If DefMakeData.Fld_4.Length = 8 Then
-                        DefMakeData.Fld_4 = DateFormatter.ToYMDFormat(DefMakeData.Fld_4, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD)
+                        DefMakeData.Fld_4 = Com06.ToYMDFormat(DefMakeData.Fld_4, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
                     End If
                     DefMakeData.Fld_5 = PI_DataLst(i).TOKSK_RM
                     DefMakeData.Fld_6 = PI_DataLst(i).NOUNYU_NM1
@@ -220,7 +220,7 @@ PROC_EXIT:
 
             ' Rows match PI_DataLst one to one, so the index returned here refers to PI_DataLst.
             ' Any non-zero result returns -255.
-            If SearchDialog.ShowSansyo(Me, "受注No", SansyoStyle, MakeDataLst, PO_SelIdx, False) <> 0 Then GoTo PROC_EXIT
+            If FK05.ShowSansyo(Me, "受注No", SansyoStyle, MakeDataLst, PO_SelIdx, False) <> 0 Then GoTo PROC_EXIT
 
             RtnCode = 0
 
@@ -247,7 +247,7 @@ PROC_EXIT:
     ''' <param name="PI_FindSiyoKbn">使用区分</param>
     ''' <returns></returns>
     Private Function GetSirskStruct(ByVal PI_SirskCd As String,
-                    Optional ByVal PI_FindSiyoKbn As MasterDefinitions.defFindSiyoKbn = MasterDefinitions.defFindSiyoKbn.SiyoOn) As Integer
+                    Optional ByVal PI_FindSiyoKbn As MstDef.defFindSiyoKbn = MstDef.defFindSiyoKbn.SiyoOn) As Integer
 
         Dim RtnCode As Integer = -255     '戻り値
         Dim RtnSts As Integer

@@ -1,6 +1,6 @@
 Imports FarPoint.Win.Spread
 Partial Public Class ProcessingInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '================================================================================
     '   共通変数
@@ -146,7 +146,7 @@ Partial Public Class ProcessingInputForm
 
                     ' The SOUKO fields are written only when gunyUSE_SOUKO is Allowed. Otherwise
                     ' those cells keep what SpdAddNewRow left in them.
-                    If GlobalSettings.gunyUSE_SOUKO = Definitions.genmKyokaKbn.Allowed Then
+                    If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                         With .Fld(18)
                             SpdComm.SetCellValue_String(spd1_Main, nDetRow + .Dan, .Retu, PI_Bd(nDataRow).SOUKO_CD)
                         End With

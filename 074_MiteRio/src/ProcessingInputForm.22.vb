@@ -1,7 +1,7 @@
 Imports MiteRio.ControlDefaults
 
 Partial Public Class ProcessingInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '共通項目設定
 #Region "画面共通"
@@ -77,7 +77,7 @@ Partial Public Class ProcessingInputForm
         Dim PCShrKbnSlctd As String = ""
         Dim TankaPrcs As Decimal = 0
         Dim tmpDec As Decimal
-        Dim TkmSbt As CostDefinitions.genmKngHsuFl
+        Dim TkmSbt As FKDef.genmKngHsuFl
         Try
             With m_SpdInfo
                 '画面の項目チェック
@@ -86,7 +86,7 @@ Partial Public Class ProcessingInputForm
                 'データのクリアー、また、次行以降の解除・ボタンの使用禁止
 
                 DenkuCode = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(30).Dan, .Fld(30).Retu)
-                DenkuIdx = RateMasterLookup.FK07_GetDenkuIdx(m_DenkuMac, DenkuCode)
+                DenkuIdx = FK07.FK07_GetDenkuIdx(m_DenkuMac, DenkuCode)
                 DenkuName = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(4).Dan, .Fld(4).Retu)
 
                 SuryoPrcs = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(20).Dan, .Fld(20).Retu)
@@ -101,7 +101,7 @@ Partial Public Class ProcessingInputForm
                 Dim AmjPrcsZar As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(C_ZAIFIELD_COLS).Dan, .Fld(C_ZAIFIELD_COLS).Retu)
                 Dim SuryoFugo As Integer = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(32).Dan, .Fld(32).Retu)
                 Dim TankaFugo As Integer = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(34).Dan, .Fld(34).Retu)
-                TkmSbt = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(39).Dan, .Fld(39).Retu), CostDefinitions.genmKngHsuFl)
+                TkmSbt = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(39).Dan, .Fld(39).Retu), FKDef.genmKngHsuFl)
 
                 '数量は最大値・最小値にしかならさない
                 SuryoPrcs = Math.Abs(SuryoPrcs) * m_DenkuMac(DenkuIdx).SUR_FUGO

@@ -1,7 +1,7 @@
 Option Strict On
 
 Partial Public Class ProcessingInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '------------------------------------------------------------------------------------
     '　機能：［品目コード］が入力された時の処理
@@ -11,7 +11,7 @@ Partial Public Class ProcessingInputForm
     '　備考：
     '------------------------------------------------------------------------------------
     Private Sub SpdInput_On_HinCd_Input(ByVal PI_FirstRow As Integer, _
-                                        ByVal PI_HinStruct As StaffData.gtypHin_Rec, _
+                                        ByVal PI_HinStruct As FK02.gtypHin_Rec, _
                                         Optional ByVal PI_RefreshTotal As Boolean = True)
 
         Dim WK_ERR_MSG As String
@@ -27,7 +27,7 @@ Partial Public Class ProcessingInputForm
             With m_SpdInfo
                 WK_HIN_KBN = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(30).Dan, .Fld(30).Retu)
             End With
-            Dim WK_DenkuIdx As Integer = VoucherCategories.FK07_GetDenkuIdx(m_DenkuMac, WK_HIN_KBN)
+            Dim WK_DenkuIdx As Integer = FK07.FK07_GetDenkuIdx(m_DenkuMac, WK_HIN_KBN)
 
             Dim WK_RYOU As Decimal
             Dim WK_JUR As Decimal
@@ -53,7 +53,7 @@ Partial Public Class ProcessingInputForm
             End With
 
             '品区分　２→５　（２度入力のため。ただし、１行目の時は除外）
-            If WK_HIN_KBN <> "K13" Or PI_HinStruct.LOT_FL = Definitions.genmLotFl.Normal Then
+            If WK_HIN_KBN <> "K13" Or PI_HinStruct.LOT_FL = FKDef.genmLotFl.Normal Then
                 ' Fields 2 and 3 stay only for category K13 with a non-Normal lot flag. The locals
                 ' read above keep the old values either way.
                 With m_SpdInfo
@@ -73,7 +73,7 @@ Partial Public Class ProcessingInputForm
                 SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(7).Dan, .Fld(7).Retu, Trim(PI_HinStruct.HIN_NM2))
 
                 '倉庫使用区分
-                If GlobalSettings.gunyUSE_SOUKO = Definitions.genmKyokaKbn.Allowed Then
+                If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                     '倉庫が有りの場合は使用する（ただし、品区分「１」のものは注意）
                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(18).Dan, .Fld(18).Retu, "")
                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(19).Dan, .Fld(19).Retu, "")
@@ -159,7 +159,7 @@ Partial Public Class ProcessingInputForm
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(46).Dan, .Fld(46).Retu, 0)           '現在重量
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(48).Dan, .Fld(48).Retu, 0)           '現在数量
 
-                If GlobalSettings.gunyUSE_SOUKO = Definitions.genmKyokaKbn.Allowed Then  '使用のとき
+                If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then  '使用のとき
                     If PI_HinStruct.ZAIKO_YOUHI = 1 Then  '材料フラグが1
                         ' A K13 row that already had a warehouse keeps it. Any other row gets the
                         ' staff member's default. When ZAIKO_YOUHI is not 1, the warehouse stays

@@ -8,7 +8,7 @@ Imports FarPoint.Win.Spread.CellType
 Imports LornefenUtility
 
 Partial Public Class ProcessingInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     'スプレッド情報
 
@@ -37,7 +37,7 @@ Partial Public Class ProcessingInputForm
                 SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(7).Dan, .Fld(7).Retu, "")
                 ' The warehouse cells are reset only when warehouse use is allowed. Otherwise they
                 ' are left untouched.
-                If GlobalSettings.gunyUSE_SOUKO = Definitions.genmKyokaKbn.Allowed Then
+                If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(18).Dan, .Fld(18).Retu, "")
                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(19).Dan, .Fld(19).Retu, "")
                 End If
@@ -120,7 +120,7 @@ Partial Public Class ProcessingInputForm
 
                 ' The integer cell value is converted to the enum implicitly, which Option Strict
                 ' Off permits.
-                Dim wkJurTani As Definitions.genmJurKeiFl = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(37).Dan, .Fld(37).Retu)
+                Dim wkJurTani As FKDef.genmJurKeiFl = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(37).Dan, .Fld(37).Retu)
 
                 Dim wkSKanKaisuTani As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(35).Dan, .Fld(35).Retu)
                 Dim wkSKanKaisuAll As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(36).Dan, .Fld(36).Retu)
@@ -132,7 +132,7 @@ Partial Public Class ProcessingInputForm
                 Dim wkZai_Renban As Integer = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(3).Dan, .Fld(3).Retu)
 
                 '材料
-                Dim wkLotFl As Definitions.genmLotFl = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(33).Dan, .Fld(33).Retu)
+                Dim wkLotFl As FKDef.genmLotFl = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(33).Dan, .Fld(33).Retu)
 
                 '材料情報参照（Lot・Coil時）
                 Dim wkSrhZai_Cd As String = ""
@@ -141,8 +141,8 @@ Partial Public Class ProcessingInputForm
                 ' The lot lookup runs only for a LOT row whose unit is Coil and whose material
                 ' code is blank. In every other case the row's own material code and serial number
                 ' are used as they are.
-                If (wkLotFl = Definitions.genmLotFl.LOT) AndAlso
-                    (wkJurTani = Definitions.genmJurKeiFl.Coil) _
+                If (wkLotFl = FKDef.genmLotFl.LOT) AndAlso
+                    (wkJurTani = FKDef.genmJurKeiFl.Coil) _
                     AndAlso (Trim(wkZai_Cd) = "") Then
                     ' The first entry whose GROUP_NO equals the item number wins, and later
                     ' duplicates are ignored. If nothing matches, the code stays "" and the serial
@@ -163,14 +163,14 @@ Partial Public Class ProcessingInputForm
                 Dim wkKanKaisuSu As Decimal = Nothing
                 ' Rows whose unit is NotNeed skip both the calculation and the write-back below,
                 ' so their cells stay as entered.
-                If wkJurTani <> Definitions.genmJurKeiFl.NotNeed Then
+                If wkJurTani <> FKDef.genmJurKeiFl.NotNeed Then
                     Call AutoCalc_TaniJur(
                             wkKakuritu, wkTaniSu, wkKanKaisuSu, wkChoutatuAllSu, wkSKanKaisuTani, wkSKanKaisuAll,
                                 wkSrhZai_Cd, wkSrhZai_Renban, wkJurTani, wkLotFl, wkZaiChokuZai)
                 End If
 
                 '材料直材セット(No.1953　「C,E」工程　ケース①）
-                If wkJurTani <> Definitions.genmJurKeiFl.NotNeed Then
+                If wkJurTani <> FKDef.genmJurKeiFl.NotNeed Then
                     ' The direct material value left in wkZaiChokuZai after the calculation is
                     ' written back before the per-unit recalculation reads Fld(17) again.
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu, wkZaiChokuZai, True)
@@ -206,20 +206,20 @@ Partial Public Class ProcessingInputForm
 
                 Dim wkKakuritu As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(20).Dan, .Fld(20).Retu)
                 Dim wkTaniJur As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(21).Dan, .Fld(21).Retu)
-                Dim wkJurTani As Definitions.genmJurKeiFl = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(37).Dan, .Fld(37).Retu)
+                Dim wkJurTani As FKDef.genmJurKeiFl = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(37).Dan, .Fld(37).Retu)
                 Dim wkSKanKaisuTani As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(14).Dan, .Fld(14).Retu)
 
                 '材料直材
                 Dim wkZaiChokuZai As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu)
 
-                Dim wkJurHsuFL As Definitions.genmJurHsuFl = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(34).Dan, .Fld(34).Retu)
+                Dim wkJurHsuFL As FKDef.genmJurHsuFl = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(34).Dan, .Fld(34).Retu)
 
                 ' As in SpdInput_On_Sunpou, NotNeed rows are neither recalculated nor written.
-                If wkJurTani <> Definitions.genmJurKeiFl.NotNeed Then
+                If wkJurTani <> FKDef.genmJurKeiFl.NotNeed Then
                     Call AutoCalc_Jur(wkJurTani, wkZaiChokuZai, wkSKanKaisuTani, wkKakuritu, wkJurHsuFL, wkTaniJur)
                 End If
 
-                If wkJurTani <> Definitions.genmJurKeiFl.NotNeed Then
+                If wkJurTani <> FKDef.genmJurKeiFl.NotNeed Then
                     ' SpdInput_On_Jur runs only when wkChkFl comes back True from this set call.
                     ' It starts False, so nothing cascades otherwise.
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(21).Dan, .Fld(21).Retu, wkTaniJur, wkChkFl)

@@ -6,7 +6,7 @@ Imports FarPoint.Win.Spread
 '''--------------------------------------------------------------------------------------------
 
 Partial Public Class ProcessingInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "スプレッドの列定義"
     '--------------------------------------------------------------------------------------------
@@ -31,8 +31,8 @@ Partial Public Class ProcessingInputForm
             Dim TaniJur_Inp As Decimal
             Dim TaniGen_Inp As Decimal
             Dim Suryo_Inp As Decimal
-            Dim JurKei_FL As CostDefinitions.genmJurKeiFl
-            Dim LOT_FL As CostDefinitions.genmLotFl
+            Dim JurKei_FL As FKDef.genmJurKeiFl
+            Dim LOT_FL As FKDef.genmLotFl
 
             ' Each cell is addressed as PI_FirstRow plus the field's Dan offset, with Retu as the
             ' column. One record can span several sheet rows, so PI_FirstRow must be the record's
@@ -64,13 +64,13 @@ Partial Public Class ProcessingInputForm
                     'データを取得
                     Select Case GetLotRrenban(PI_FirstRow, False, LotNo_Inp, m_MeisaiInput_LotNo, sMSGCBT)
                         Case 0 '	正常終了
-                            ' The search result is left in the shared StaffData.gusrFK02_Hin. It
+                            ' The search result is left in the shared FK02.gusrFK02_Hin. It
                             ' is copied into m_MeisaiInput_Hin right after a 0 result, before any
                             ' other call.
-                            Select Case StaffData.FK02_Search_Hin(m_MeisaiInput_LotNo.HIN_CD _
-                                           , False, StaffData.StaffUsageFilter.SiyoOn, "", "", "", 0, -1, 1, 0, 0, 0, 0)
+                            Select Case FK02.FK02_Search_Hin(m_MeisaiInput_LotNo.HIN_CD _
+                                           , False, FK02.FK02Siyokbn.SiyoOn, "", "", "", 0, -1, 1, 0, 0, 0, 0)
                                 Case 0 '   マスタにデータが取得される
-                                    m_MeisaiInput_Hin = StaffData.gusrFK02_Hin      '品名マスター
+                                    m_MeisaiInput_Hin = FK02.gusrFK02_Hin      '品名マスター
                                     '品種コードを表示と変数へ設定
                                     SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(4).Dan _
                                                      , m_SpdInfo.Fld(4).Retu _
@@ -231,10 +231,10 @@ Partial Public Class ProcessingInputForm
                                     End With
                                     ' The product lookup repeats the code 0 branch for the lot
                                     ' picked in the dialog.
-                                    Select Case StaffData.FK02_Search_Hin(m_MeisaiInput_LotNo.HIN_CD _
-                                                                 , False, StaffData.StaffUsageFilter.SiyoOn, "", "", "", 0, -1, 1, 0, 0, 0, 0)
+                                    Select Case FK02.FK02_Search_Hin(m_MeisaiInput_LotNo.HIN_CD _
+                                                                 , False, FK02.FK02Siyokbn.SiyoOn, "", "", "", 0, -1, 1, 0, 0, 0, 0)
                                         Case 0 '   マスタにデータが取得される
-                                            m_MeisaiInput_Hin = StaffData.gusrFK02_Hin      '品名マスター
+                                            m_MeisaiInput_Hin = FK02.gusrFK02_Hin      '品名マスター
 
                                             '品種コードを表示と変数へ設定
                                             SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(4).Dan _

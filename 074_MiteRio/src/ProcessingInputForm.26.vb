@@ -4,7 +4,7 @@ Imports FarPoint.Win
 
 Partial Public Class ProcessingInputForm
 
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "変数定義"
 
@@ -34,15 +34,15 @@ Partial Public Class ProcessingInputForm
         Dim wTanka As Decimal = 0
         Dim wKin As Decimal = 0
 
-        Dim wKngHsuFl As CostDefinitions.genmKngHsuFl
+        Dim wKngHsuFl As FKDef.genmKngHsuFl
 
         Dim wTaniJur As Decimal = 0
-        Dim wJurKeiFl As CostDefinitions.genmJurKeiFl = CostDefinitions.genmJurKeiFl.NotNeed
+        Dim wJurKeiFl As FKDef.genmJurKeiFl = FKDef.genmJurKeiFl.NotNeed
 
         Dim wJur As Decimal = 0
         Dim wRenkan As Decimal = 0
 
-        Dim wLotFl As CostDefinitions.genmLotFl = CostDefinitions.genmLotFl.Normal
+        Dim wLotFl As FKDef.genmLotFl = FKDef.genmLotFl.Normal
 
         Dim wRoundSu As Decimal = 0
         Dim wZaiJur As Decimal = 0
@@ -153,7 +153,7 @@ Partial Public Class ProcessingInputForm
                 Next
 
                 '単位重量の計算
-                If wJurKeiFl = CostDefinitions.genmJurKeiFl.Coil Then
+                If wJurKeiFl = FKDef.genmJurKeiFl.Coil Then
                     Call AutoCalc_TaniJur _
                     (wJur, wRenkan, CDec(0), CDec(0), wSiireJur, wHyoMetuke, wLotNo, wLotRenban, wJurKeiFl, wLotFl, _
                      wTaniJur)
@@ -177,11 +177,11 @@ Partial Public Class ProcessingInputForm
                     wTanka = wGentanka
                 ElseIf wGTnkKbn = "K" Then
                     If wZaiJur <> 0 Then
-                        wTanka = CDec(CommonCalc.COM07_RoundDecimal(wGenka / wZaiJur, GlobalSettings.gKetaTANKA_SYOSU_CALC, CommonCalc.Com07_RoundKbn.UpDown, False))
+                        wTanka = CDec(Com07.COM07_RoundDecimal(wGenka / wZaiJur, FK01.gKetaTANKA_SYOSU_CALC, Com07.Com07_RoundKbn.UpDown, False))
                     End If
                 Else
                     If wRoundSu <> 0 Then
-                        wTanka = CDec(CommonCalc.COM07_RoundDecimal(wGenka / wRoundSu, GlobalSettings.gKetaTANKA_SYOSU_CALC, CommonCalc.Com07_RoundKbn.UpDown, False))
+                        wTanka = CDec(Com07.COM07_RoundDecimal(wGenka / wRoundSu, FK01.gKetaTANKA_SYOSU_CALC, Com07.Com07_RoundKbn.UpDown, False))
                     End If
                 End If
 
@@ -241,18 +241,18 @@ Partial Public Class ProcessingInputForm
 
         Dim wKbnRenew As Boolean = False
 
-        Dim wKngHsuFl As CostDefinitions.genmKngHsuFl
+        Dim wKngHsuFl As FKDef.genmKngHsuFl
 
         Dim wTanka As Decimal = 0
         Dim wKin As Decimal = 0
         Dim wGTnkKbn As String = ""
-        Dim wJurKeiFl As CostDefinitions.genmJurKeiFl = CostDefinitions.genmJurKeiFl.NotNeed
+        Dim wJurKeiFl As FKDef.genmJurKeiFl = FKDef.genmJurKeiFl.NotNeed
 
         Dim wRenkan As Decimal = 0
         Dim wJur As Decimal = 0
         Dim wTaniJur As Decimal = 0
 
-        Dim wJurHsuFl As CostDefinitions.genmJurHsuFl = CostDefinitions.genmJurHsuFl.MarumeJis
+        Dim wJurHsuFl As FKDef.genmJurHsuFl = FKDef.genmJurHsuFl.MarumeJis
 
         Dim wRoundSu As Decimal = 0
 
@@ -316,12 +316,12 @@ Partial Public Class ProcessingInputForm
                 End With
 
                 ' Rows with metering flag NotNeed keep the weight already in the cell.
-                If wJurKeiFl <> CostDefinitions.genmJurKeiFl.NotNeed Then
+                If wJurKeiFl <> FKDef.genmJurKeiFl.NotNeed Then
 
                     Call AutoCalc_Jur(wJurKeiFl, wTaniJur, wRenkan, wRoundSu, wJurHsuFl, wJur)
                 End If
 
-                If wJurKeiFl <> CostDefinitions.genmJurKeiFl.NotNeed Then
+                If wJurKeiFl <> FKDef.genmJurKeiFl.NotNeed Then
                     With .Fld(21)
                         SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, wJur, wKbnRenew)
                     End With
@@ -389,7 +389,7 @@ Partial Public Class ProcessingInputForm
 
         Dim wMsg As String = ""
 
-        Dim wKngHsuFl As CostDefinitions.genmKngHsuFl
+        Dim wKngHsuFl As FKDef.genmKngHsuFl
 
         Dim wDenku As String = ""
         Dim wTanka As Decimal = 0
@@ -488,7 +488,7 @@ Partial Public Class ProcessingInputForm
 
         Dim wDenkuIdx As Integer
 
-        Dim wKngHsuFl As CostDefinitions.genmKngHsuFl
+        Dim wKngHsuFl As FKDef.genmKngHsuFl
 
         Dim wTanka As Decimal = 0
         Dim wKin As Decimal = 0
@@ -501,7 +501,7 @@ Partial Public Class ProcessingInputForm
         Dim wKazeiKbn As String = ""
 
         '単価(0:単価,1:現在単価,2:標準原価)
-        Dim wGenTankaKbn As CostDefinitions.genmGenkaHou
+        Dim wGenTankaKbn As FKDef.genmGenkaHou
 
         'LOT単価対応（20140626）
         Dim wLotTnk As Decimal = 0
@@ -521,7 +521,7 @@ Partial Public Class ProcessingInputForm
                 End With
 
                 ' The index found here selects the sign applied to the price below.
-                wDenkuIdx = RateMasterLookup.FK07_GetDenkuIdx(m_DenkuMac, wDenku)
+                wDenkuIdx = FK07.FK07_GetDenkuIdx(m_DenkuMac, wDenku)
 
                 '課税区分
                 With .Fld(4)
@@ -583,7 +583,7 @@ Partial Public Class ProcessingInputForm
 
                 Select Case wGenTankaKbn
 
-                    Case CostDefinitions.genmGenkaHou.StandardCost  '標準原価
+                    Case FKDef.genmGenkaHou.StandardCost  '標準原価
 
                         ' Basis "K" takes the Fld(41) value. Any other basis takes the Fld(40)
                         ' value.
@@ -593,10 +593,10 @@ Partial Public Class ProcessingInputForm
                             wTanka = wGenkazei
                         End If
 
-                    Case CostDefinitions.genmGenkaHou.Lot  'LOT単価（20140701）
+                    Case FKDef.genmGenkaHou.Lot  'LOT単価（20140701）
 
                         'LOT単価取得（20140626）
-                        If LotInputs.GetLotTnk(wGno, wLotTnk, wLotGenTanka, wMsg) <> 0 Then
+                        If FK13Lot.GetLotTnk(wGno, wLotTnk, wLotGenTanka, wMsg) <> 0 Then
 
                             wLotTnk = wGenkazei
                             wLotGenTanka = wGentanka
@@ -674,7 +674,7 @@ Partial Public Class ProcessingInputForm
 
         Dim wKbnRenew As Boolean = False
 
-        Dim wKngHsuFl As CostDefinitions.genmKngHsuFl
+        Dim wKngHsuFl As FKDef.genmKngHsuFl
 
         Dim wDenku As String = ""
         Dim wTanka As Decimal = 0

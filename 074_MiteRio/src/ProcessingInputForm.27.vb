@@ -5,7 +5,7 @@ Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.Model
 
 Partial Public Class ProcessingInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '===========================================@@@Win/Frm/ProcessingInputForm.vb=====
 
@@ -85,7 +85,7 @@ Partial Public Class ProcessingInputForm
 
 
             '2015/08/26 ＡＤＤ　START
-            Dim intJyoutai_Fl As Definitions.genmLotFl
+            Dim intJyoutai_Fl As FKDef.genmLotFl
             Dim intBefore_HIkiate_Sct_Fl As Integer '0:1:2:3:4
             Dim intBefore_KeisyaUse_Sct_Fl As Integer '0:1
             Dim intBefore_LotHIkiate_Su As Integer 'LOT引当数
@@ -107,7 +107,7 @@ Partial Public Class ProcessingInputForm
             intLockflag = SpdComm.GetCellValue_Integer(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(33).Dan, m_SpdInfo.Fld(33).Retu)
             ' CType to an enum does not check the value, so an integer outside genmLotFl still
             ' passes and just fails the LOT comparison.
-            intJyoutai_Fl = CType(intLockflag, Definitions.genmLotFl)
+            intJyoutai_Fl = CType(intLockflag, FKDef.genmLotFl)
 
 
             '2015/08/26 ＡＤＤ
@@ -153,7 +153,7 @@ Partial Public Class ProcessingInputForm
                 SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(16).Dan, m_SpdInfo.Fld(16).Retu, False) '管理符号２
                 ' When warehouses are not allowed, Fld(18) is not touched at all and keeps its
                 ' previous state.
-                If GlobalSettings.gunyUSE_SOUKO = Definitions.genmKyokaKbn.Allowed Then
+                If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                     SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(18).Dan, m_SpdInfo.Fld(18).Retu, False) '倉庫(KEEP用) 2010/1/13
                 End If
 
@@ -200,7 +200,7 @@ Partial Public Class ProcessingInputForm
                 SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(25).Dan, m_SpdInfo.Fld(25).Retu, True) '発注数量
 
                 ' As above, Fld(18) is only changed when warehouses are allowed.
-                If GlobalSettings.gunyUSE_SOUKO = Definitions.genmKyokaKbn.Allowed Then
+                If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                     ' And binds tighter than Or, so this reads K14 Or (all five before-values are
                     ' zero). Or and And evaluate every operand. The same rule gates Fld(4), Fld(1)
                     ' and the reason field.
@@ -208,9 +208,9 @@ Partial Public Class ProcessingInputForm
                 End If
                 ' AndAlso skips the group unless the lot flag is LOT. The reason field therefore
                 ' opens only for LOT rows that also pass the K14-or-all-zero rule.
-                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(2).Dan, m_SpdInfo.Fld(2).Retu, intJyoutai_Fl = Definitions.genmLotFl.LOT AndAlso (strKojyo_cd = "K14" Or intBefore_HIkiate_Sct_Fl = 0 And intBefore_KeisyaUse_Sct_Fl = 0 And intBefore_LotHIkiate_Su = 0 And intBefore_KeisyaUse_Su = 0 And intBefore_ZaiKeep_Su = 0)) '理由
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(2).Dan, m_SpdInfo.Fld(2).Retu, intJyoutai_Fl = FKDef.genmLotFl.LOT AndAlso (strKojyo_cd = "K14" Or intBefore_HIkiate_Sct_Fl = 0 And intBefore_KeisyaUse_Sct_Fl = 0 And intBefore_LotHIkiate_Su = 0 And intBefore_KeisyaUse_Su = 0 And intBefore_ZaiKeep_Su = 0)) '理由
                 ' Opens only for K13 with the global switch on. Every other code locks it.
-                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(27).Dan, m_SpdInfo.Fld(27).Retu, strKojyo_cd = "K13" And GlobalSettings.gkinoMAC_USE_JYUNO) '純総重量
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(27).Dan, m_SpdInfo.Fld(27).Retu, strKojyo_cd = "K13" And FK01.gkinoMAC_USE_JYUNO) '純総重量
             End If
 
         Catch ex As Exception
@@ -347,8 +347,8 @@ Partial Public Class ProcessingInputForm
             With m_BdTotal
                 ' The labels are written before the range check, so an out-of-range total is shown
                 ' while the message is up.
-                SetNumericLabelText(Me.lblTotal_MeiInsu, .INSU, GlobalSettings.gstrFmtSurSyosuDisp)
-                SetNumericLabelText(Me.lblTotal_MeiJur, .JUR, GlobalSettings.gstrFmtJurSyosuDisp)
+                SetNumericLabelText(Me.lblTotal_MeiInsu, .INSU, FK01.gstrFmtSurSyosuDisp)
+                SetNumericLabelText(Me.lblTotal_MeiJur, .JUR, FK01.gstrFmtJurSyosuDisp)
 
             End With
 

@@ -1,7 +1,7 @@
 Option Explicit On
 
 Partial Public Class ProcessingInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region " 定数宣言 "
 
@@ -39,8 +39,8 @@ Partial Public Class ProcessingInputForm
                                  ByVal PI_Metuke As Decimal, _
                                  ByVal PI_LotNo As String, _
                                  ByVal PI_LotRenban As Integer, _
-                                 ByVal PI_JurKeiFl As CostDefinitions.genmJurKeiFl, _
-                                 ByVal PI_LotFl As CostDefinitions.genmLotFl, _
+                                 ByVal PI_JurKeiFl As FKDef.genmJurKeiFl, _
+                                 ByVal PI_LotFl As FKDef.genmLotFl, _
                                  ByRef PO_TaniJur As Decimal)
 
         Dim strErrMsg As String = ""
@@ -50,7 +50,7 @@ Partial Public Class ProcessingInputForm
         Dim decSunpou2 As Decimal = 0
         Dim decSunpou4 As Decimal = 0
         Dim decHijyu As Decimal = 0
-        Dim typLotInputInfo As LotInputs.gtypeLotInputInfo = Nothing
+        Dim typLotInputInfo As FK13Lot.gtypeLotInputInfo = Nothing
 
         Try
 
@@ -67,7 +67,7 @@ Partial Public Class ProcessingInputForm
             '-------------------------
             ' 単位重量(ton)
             '-------------------------
-            If GlobalSettings.gunyMARUME_KEI_HOU = CostDefinitions.genmMarumeKeiHou.Jis Then
+            If FK01.gunyMARUME_KEI_HOU = FKDef.genmMarumeKeiHou.Jis Then
                 ' This is reached only under the JIS rounding setting. Under any other setting
                 ' decTaniJur stays 0, and the caller's PO_TaniJur is overwritten with 0 at the
                 ' end, even for the shapes that would otherwise keep the entered value.
@@ -76,66 +76,66 @@ Partial Public Class ProcessingInputForm
                     ' The density is replaced by density × 3.1416 ÷ 1000, rounded with 4 digits,
                     ' so this rounded factor and not the raw density feeds the weight. Example
                     ' with density 7.85: 7.85 × 3.1416 ÷ 1000 = 0.02466156 before rounding.
-                    Case CostDefinitions.genmJurKeiFl.Kan      ' 管
+                    Case FKDef.genmJurKeiFl.Kan      ' 管
 
                         ' 直径(Φ)
-                        decHijyu = CommonCalc.COM07_MarumeEx(decHijyu * 3.1416 / 1000, 4, True)
+                        decHijyu = Com07.COM07_MarumeEx(decHijyu * 3.1416 / 1000, 4, True)
 
                         ' 単位重量(ton)(JIS丸め)
-                        decTaniJur = CommonCalc.COM07_MarumeEx(CDec(CommonCalc.COM07_MarumeEx((decSunpou1 - decSunpou2) * decSunpou2 * decHijyu, 3, True)) * decSunpou4 / 1000, 3, True) 'ADD 2021.07.08
+                        decTaniJur = Com07.COM07_MarumeEx(CDec(Com07.COM07_MarumeEx((decSunpou1 - decSunpou2) * decSunpou2 * decHijyu, 3, True)) * decSunpou4 / 1000, 3, True) 'ADD 2021.07.08
 
                     ' This uses the same factor as the pipe case on (decSunpou1 ÷ 2)². The result
                     ' is rounded with 3 digits, then scaled by decSunpou4 ÷ 1000 and rounded
                     ' again. Both roundings apply, so merging them can change the last digit.
-                    Case CostDefinitions.genmJurKeiFl.Maru     ' 丸
+                    Case FKDef.genmJurKeiFl.Maru     ' 丸
 
                         ' 直径(Φ)
-                        decHijyu = CommonCalc.COM07_MarumeEx(decHijyu * 3.1416 / 1000, 4, True)
+                        decHijyu = Com07.COM07_MarumeEx(decHijyu * 3.1416 / 1000, 4, True)
 
                         '単位重量(ton)(JIS丸め)
-                        decTaniJur = CommonCalc.COM07_MarumeEx(CDec(CommonCalc.COM07_MarumeEx((decSunpou1 / 2) * (decSunpou1 / 2) * decHijyu, 3, True)) * decSunpou4 / 1000, 3, True) 'ADD 2021.07.08
+                        decTaniJur = Com07.COM07_MarumeEx(CDec(Com07.COM07_MarumeEx((decSunpou1 / 2) * (decSunpou1 / 2) * decHijyu, 3, True)) * decSunpou4 / 1000, 3, True) 'ADD 2021.07.08
 
                     ' This shape uses the raw density with no 3.1416 factor. Example before
                     ' rounding: 50 × 6 × 7.85 ÷ 1000 = 2.355, then × 3000 ÷ 1000 = 7.065.
-                    Case CostDefinitions.genmJurKeiFl.FlatBar  ' フラットバー
+                    Case FKDef.genmJurKeiFl.FlatBar  ' フラットバー
 
                         ' 単位重量(ton)(JIS丸め)
-                        decTaniJur = CommonCalc.COM07_MarumeEx(CDec(CommonCalc.COM07_MarumeEx(((decSunpou1 * decSunpou2 * decHijyu) / 1000), 3, True)) * decSunpou4 / 1000, 3, True) 'ADD 2021.07.08
+                        decTaniJur = Com07.COM07_MarumeEx(CDec(Com07.COM07_MarumeEx(((decSunpou1 * decSunpou2 * decHijyu) / 1000), 3, True)) * decSunpou4 / 1000, 3, True) 'ADD 2021.07.08
 
                     ' The area is computed first as decSunpou2 × decSunpou4 ÷ 1,000,000, so 1000 ×
                     ' 2000 gives 2. The per-area weight is decSunpou1 × density plus PI_Metuke,
                     ' and this is the only shape that uses PI_Metuke. Example: 2 × (10 × 7.85 + 0)
                     ' = 157 before rounding.
-                    Case CostDefinitions.genmJurKeiFl.Ita      ' 板
+                    Case FKDef.genmJurKeiFl.Ita      ' 板
 
                         Dim decTemp As Decimal = 0
 
-                        decTemp = CommonCalc.COM07_MarumeEx(decSunpou2 * decSunpou4 / 1000000, 4, True)
+                        decTemp = Com07.COM07_MarumeEx(decSunpou2 * decSunpou4 / 1000000, 4, True)
 
                         ' m2*比重(kg/m2)
-                        decHijyu = CommonCalc.COM07_MarumeEx(decSunpou1 * decHijyu, 4, True)
+                        decHijyu = Com07.COM07_MarumeEx(decSunpou1 * decHijyu, 4, True)
 
                         ' t/m2*kg/m2
                         decHijyu = decHijyu + PI_Metuke
-                        decTaniJur = CommonCalc.COM07_MarumeEx((decTemp * decHijyu), 3, True)
+                        decTaniJur = Com07.COM07_MarumeEx((decTemp * decHijyu), 3, True)
 
                     ' This uses the raw density and the fixed factor 3.464 on (decSunpou1 ÷ 2)²;
                     ' decSunpou2 plays no part here.
-                    Case CostDefinitions.genmJurKeiFl.Rokkaku  ' 六角
+                    Case FKDef.genmJurKeiFl.Rokkaku  ' 六角
 
                         ' 面間3
-                        decTaniJur = CommonCalc.COM07_MarumeEx(CDec(CommonCalc.COM07_MarumeEx((((decSunpou1 / 2) * (decSunpou1 / 2)) * 3.464 * decHijyu) / 1000, 3, True)) * decSunpou4 / 1000, 3, True)
+                        decTaniJur = Com07.COM07_MarumeEx(CDec(Com07.COM07_MarumeEx((((decSunpou1 / 2) * (decSunpou1 / 2)) * 3.464 * decHijyu) / 1000, 3, True)) * decSunpou4 / 1000, 3, True)
 
-                    Case CostDefinitions.genmJurKeiFl.Coil
+                    Case FKDef.genmJurKeiFl.Coil
 
                         ' Lot data is used only for a LOT-type line that has a lot number or a
                         ' nonzero sequence. If the lookup fails, Exit Try skips the fallback
                         ' below, so the result is 0 rather than the entered weight, and any
                         ' message the lookup set is shown in Finally.
-                        If PI_LotFl = CostDefinitions.genmLotFl.LOT And Not (PI_LotNo = "" And PI_LotRenban = 0) Then
+                        If PI_LotFl = FKDef.genmLotFl.LOT And Not (PI_LotNo = "" And PI_LotRenban = 0) Then
 
                             ' LOT情報取得
-                            If LotInputs.GetLotInputInfo(PI_LotRenban, typLotInputInfo, strErrMsg, PI_LotNo) <> 0 Then Exit Try
+                            If FK13Lot.GetLotInputInfo(PI_LotRenban, typLotInputInfo, strErrMsg, PI_LotNo) <> 0 Then Exit Try
 
                             ' 総重量をセットで重量計算
                             If typLotInputInfo.LOT_INSU <> 0 And typLotInputInfo.LOT_SUNPOU_2 <> 0 Then
@@ -143,7 +143,7 @@ Partial Public Class ProcessingInputForm
                                 ' ÷ LOT_INSU ÷ LOT_SUNPOU_2, e.g. 500 × 10 ÷ 4 ÷ 1250 = 1. The
                                 ' guard above keeps both divisors nonzero; when either is 0,
                                 ' nothing is computed here.
-                                decTaniJur = CommonCalc.COM07_MarumeEx(((decSunpou2 * typLotInputInfo.LOT_JUR) / typLotInputInfo.LOT_INSU) / typLotInputInfo.LOT_SUNPOU_2, 3, True)
+                                decTaniJur = Com07.COM07_MarumeEx(((decSunpou2 * typLotInputInfo.LOT_JUR) / typLotInputInfo.LOT_INSU) / typLotInputInfo.LOT_SUNPOU_2, 3, True)
                             End If
                         End If
 
@@ -154,12 +154,12 @@ Partial Public Class ProcessingInputForm
                             decTaniJur = PO_TaniJur
                         End If
 
-                    Case CostDefinitions.genmJurKeiFl.JurSur
+                    Case FKDef.genmJurKeiFl.JurSur
                         ' The entered-weight shapes keep the caller's value unchanged, since
                         ' PO_TaniJur doubles as input.
                         decTaniJur = PO_TaniJur
 
-                    Case CostDefinitions.genmJurKeiFl.JurNagasaSur
+                    Case FKDef.genmJurKeiFl.JurNagasaSur
                         decTaniJur = PO_TaniJur
 
                     Case Else
@@ -235,11 +235,11 @@ Partial Public Class ProcessingInputForm
     '       : PI_JurHsuFl(重量端数処理区分)    ← 2012.7.25追加
     '       : PO_Jur(重量)                     →
     '---------------------------------------------------------------------------
-    Private Sub AutoCalc_Jur(ByVal PI_JurKeiFl As CostDefinitions.genmJurKeiFl, _
+    Private Sub AutoCalc_Jur(ByVal PI_JurKeiFl As FKDef.genmJurKeiFl, _
                                  ByVal PI_TaniJur As Decimal, _
                                  ByVal PI_Sunpou4 As Decimal, _
                                  ByVal PI_Insu As Decimal, _
-                                 ByVal PI_JurHsuFl As CostDefinitions.genmJurHsuFl, _
+                                 ByVal PI_JurHsuFl As FKDef.genmJurHsuFl, _
                                  ByRef PO_Jur As Decimal)
         Dim strErrMsg As String = ""
         Dim blnOverFlow As Boolean = False
@@ -254,53 +254,53 @@ Partial Public Class ProcessingInputForm
             Select Case PI_JurKeiFl
                 ' Each of these shapes already has a whole-piece unit weight, so the weight is
                 ' simply unit weight × count.
-                Case CostDefinitions.genmJurKeiFl.Kan,        '管
-                     CostDefinitions.genmJurKeiFl.Maru,       '丸
-                     CostDefinitions.genmJurKeiFl.Ita,        '板
-                     CostDefinitions.genmJurKeiFl.JurSur,     '重量数
-                     CostDefinitions.genmJurKeiFl.Rokkaku,    '六角
-                     CostDefinitions.genmJurKeiFl.FlatBar,    'フラットバー
-                     CostDefinitions.genmJurKeiFl.Coil        'コイル
+                Case FKDef.genmJurKeiFl.Kan,        '管
+                     FKDef.genmJurKeiFl.Maru,       '丸
+                     FKDef.genmJurKeiFl.Ita,        '板
+                     FKDef.genmJurKeiFl.JurSur,     '重量数
+                     FKDef.genmJurKeiFl.Rokkaku,    '六角
+                     FKDef.genmJurKeiFl.FlatBar,    'フラットバー
+                     FKDef.genmJurKeiFl.Coil        'コイル
 
                     '丸め区分に従った四捨五入と表示桁数指定で重量計算
                     Select Case PI_JurHsuFl
                         ' JIS rounding uses 1 digit and half-up uses 0 digits, while both
                         ' operational modes use the configured gKetaJUR_SYOSU_CALC digits. A
                         ' PI_JurHsuFl value outside these four leaves the weight at 0.
-                        Case CostDefinitions.genmJurHsuFl.MarumeJis       'JIS丸め
-                            decJur = CommonCalc.COM07_MarumeEx(PI_TaniJur * PI_Insu, 1, True)
-                        Case CostDefinitions.genmJurHsuFl.MarumeUpDown    '四捨五入
-                            decJur = CommonCalc.COM07_RoundDecimal((PI_TaniJur * PI_Insu), 0, _
-                                                                      CommonCalc.Com07_RoundKbn.UpDown, False)
-                        Case CostDefinitions.genmJurHsuFl.UnyouJis        '運用優先(JIS丸め)
-                            decJur = CommonCalc.COM07_MarumeEx(PI_TaniJur * PI_Insu, GlobalSettings.gKetaJUR_SYOSU_CALC, False)
-                        Case CostDefinitions.genmJurHsuFl.UnyouDown       '運用優先(切り捨て)
-                            decJur = CommonCalc.COM07_RoundDecimal((PI_TaniJur * PI_Insu), GlobalSettings.gKetaJUR_SYOSU_CALC, _
-                                                                      CommonCalc.Com07_RoundKbn.Down, False)
+                        Case FKDef.genmJurHsuFl.MarumeJis       'JIS丸め
+                            decJur = Com07.COM07_MarumeEx(PI_TaniJur * PI_Insu, 1, True)
+                        Case FKDef.genmJurHsuFl.MarumeUpDown    '四捨五入
+                            decJur = Com07.COM07_RoundDecimal((PI_TaniJur * PI_Insu), 0, _
+                                                                      Com07.Com07_RoundKbn.UpDown, False)
+                        Case FKDef.genmJurHsuFl.UnyouJis        '運用優先(JIS丸め)
+                            decJur = Com07.COM07_MarumeEx(PI_TaniJur * PI_Insu, FK01.gKetaJUR_SYOSU_CALC, False)
+                        Case FKDef.genmJurHsuFl.UnyouDown       '運用優先(切り捨て)
+                            decJur = Com07.COM07_RoundDecimal((PI_TaniJur * PI_Insu), FK01.gKetaJUR_SYOSU_CALC, _
+                                                                      Com07.Com07_RoundKbn.Down, False)
                     End Select
 
 
                 ' Here the unit weight is per length. It is multiplied by decSunpou4 ÷ 1000 and
                 ' rounded with 3 digits before the count is applied. Example: 2.5 × 3000 ÷ 1000 =
                 ' 7.5, and times 4 pieces gives 30.
-                Case CostDefinitions.genmJurKeiFl.JurNagasaSur    '重量長さ数
+                Case FKDef.genmJurKeiFl.JurNagasaSur    '重量長さ数
 
 
                     ' 単位重量(ton)*長さ(mm)/1000
-                    decTempJur = CommonCalc.COM07_MarumeEx((PI_TaniJur * PI_Sunpou4) / 1000, 3, True)
+                    decTempJur = Com07.COM07_MarumeEx((PI_TaniJur * PI_Sunpou4) / 1000, 3, True)
 
                     '丸め区分に従った四捨五入と表示桁数指定で重量計算
                     Select Case PI_JurHsuFl
-                        Case CostDefinitions.genmJurHsuFl.MarumeJis       'JIS丸め
-                            decJur = CommonCalc.COM07_MarumeEx(decTempJur * PI_Insu, 1, True)
-                        Case CostDefinitions.genmJurHsuFl.MarumeUpDown    '四捨五入
-                            decJur = CommonCalc.COM07_RoundDecimal((decTempJur * PI_Insu), 0, _
-                                                                      CommonCalc.Com07_RoundKbn.UpDown, False)
-                        Case CostDefinitions.genmJurHsuFl.UnyouJis        '運用優先(JIS丸め)
-                            decJur = CommonCalc.COM07_MarumeEx(decTempJur * PI_Insu, GlobalSettings.gKetaJUR_SYOSU_CALC, False)
-                        Case CostDefinitions.genmJurHsuFl.UnyouDown       '運用優先(切り捨て)
-                            decJur = CommonCalc.COM07_RoundDecimal((decTempJur * PI_Insu), GlobalSettings.gKetaJUR_SYOSU_CALC, _
-                                                                      CommonCalc.Com07_RoundKbn.Down, False)
+                        Case FKDef.genmJurHsuFl.MarumeJis       'JIS丸め
+                            decJur = Com07.COM07_MarumeEx(decTempJur * PI_Insu, 1, True)
+                        Case FKDef.genmJurHsuFl.MarumeUpDown    '四捨五入
+                            decJur = Com07.COM07_RoundDecimal((decTempJur * PI_Insu), 0, _
+                                                                      Com07.Com07_RoundKbn.UpDown, False)
+                        Case FKDef.genmJurHsuFl.UnyouJis        '運用優先(JIS丸め)
+                            decJur = Com07.COM07_MarumeEx(decTempJur * PI_Insu, FK01.gKetaJUR_SYOSU_CALC, False)
+                        Case FKDef.genmJurHsuFl.UnyouDown       '運用優先(切り捨て)
+                            decJur = Com07.COM07_RoundDecimal((decTempJur * PI_Insu), FK01.gKetaJUR_SYOSU_CALC, _
+                                                                      Com07.Com07_RoundKbn.Down, False)
                     End Select
 
 
@@ -369,7 +369,7 @@ Partial Public Class ProcessingInputForm
                              ByVal PI_Insu As Decimal, _
                              ByVal PI_Jur As Decimal, _
                              ByVal PI_Tanka As Decimal, _
-                             ByVal PI_KngHsuFl As CostDefinitions.genmKngHsuFl, _
+                             ByVal PI_KngHsuFl As FKDef.genmKngHsuFl, _
                              ByRef PO_Kin As Decimal)
 
         Dim strErrMsg As String = ""
@@ -383,13 +383,13 @@ Partial Public Class ProcessingInputForm
                 ' Only the exact code "K" prices by weight; any other value, including empty,
                 ' prices by count. Example before rounding: weight 30 at 120 gives 3600, count 4
                 ' at 120 gives 480.
-                decKin = CommonCalc.COM07_RoundDecimal((PI_Jur * PI_Tanka), 0, _
-                                              CType(PI_KngHsuFl, CommonCalc.Com07_RoundKbn), True)
+                decKin = Com07.COM07_RoundDecimal((PI_Jur * PI_Tanka), 0, _
+                                              CType(PI_KngHsuFl, Com07.Com07_RoundKbn), True)
             Else                        '員数単価の場合
                 ' Both branches round with 0 digits, with PI_KngHsuFl cast to Com07_RoundKbn. The
                 ' cast maps by numeric value, so the two enums must keep matching values.
-                decKin = CommonCalc.COM07_RoundDecimal((PI_Insu * PI_Tanka), 0, _
-                                              CType(PI_KngHsuFl, CommonCalc.Com07_RoundKbn), True)
+                decKin = Com07.COM07_RoundDecimal((PI_Insu * PI_Tanka), 0, _
+                                              CType(PI_KngHsuFl, Com07.Com07_RoundKbn), True)
             End If
 
 
@@ -474,7 +474,7 @@ Partial Public Class ProcessingInputForm
             Me.Enabled = False
 
             ' 操作ログ出力
-            GlobalSettings.FK01_WriteOpeLog("追加", "加工先コード: " & txtSirskCd.Text & ", 伝票日付: " & txtDenYmd.Text.Trim)
+            FK01.FK01_WriteOpeLog("追加", "加工先コード: " & txtSirskCd.Text & ", 伝票日付: " & txtDenYmd.Text.Trim)
 
             '--------------------------------------------
             ' 画面情報・リスト情報から構造体へ格納
@@ -519,7 +519,7 @@ Partial Public Class ProcessingInputForm
                 .Initialize()
                 .TaskType = bgKousinType.DataInsert
                 ' 更新年月日取得（サーバーから）
-                .MntYmd = GlobalSettings.gcnnMain.GetSvrTime(False)
+                .MntYmd = FK01.gcnnMain.GetSvrTime(False)
             End With
 
             ' 中断要求を初期化
@@ -599,7 +599,7 @@ Partial Public Class ProcessingInputForm
             Me.Enabled = False
 
             ' 操作ログ出力
-            GlobalSettings.FK01_WriteOpeLog("修正", "加工No: " & txtDenNo.Text & ", 加工先コード: " & txtSirskCd.Text & ", 伝票日付: " & txtDenYmd.Text.Trim)
+            FK01.FK01_WriteOpeLog("修正", "加工No: " & txtDenNo.Text & ", 加工先コード: " & txtSirskCd.Text & ", 伝票日付: " & txtDenYmd.Text.Trim)
 
             '--------------------------------------------
             ' 画面情報・リスト情報から構造体へ格納
@@ -637,7 +637,7 @@ Partial Public Class ProcessingInputForm
                 .Initialize()
                 .TaskType = bgKousinType.DataUpdate
                 ' 更新年月日取得（サーバーから）
-                .MntYmd = GlobalSettings.gcnnMain.GetSvrTime(False)
+                .MntYmd = FK01.gcnnMain.GetSvrTime(False)
             End With
 
             ' 中断要求を初期化
@@ -711,7 +711,7 @@ Partial Public Class ProcessingInputForm
             Me.Enabled = False
 
             ' 操作ログ出力
-            GlobalSettings.FK01_WriteOpeLog("削除", "加工No: " & txtDenNo.Text & ", 加工先コード: " & txtSirskCd.Text & ", 伝票日付: " & txtDenYmd.Text.Trim)
+            FK01.FK01_WriteOpeLog("削除", "加工No: " & txtDenNo.Text & ", 加工先コード: " & txtSirskCd.Text & ", 伝票日付: " & txtDenYmd.Text.Trim)
 
             ' 削除
             m_MacOld.KousinSiji = CLS_D65_Mac.EditAction.Del
@@ -739,7 +739,7 @@ Partial Public Class ProcessingInputForm
                 .Initialize()
                 .TaskType = bgKousinType.DataDelete
                 ' 更新年月日取得（サーバーから）
-                .MntYmd = GlobalSettings.gcnnMain.GetSvrTime(False)
+                .MntYmd = FK01.gcnnMain.GetSvrTime(False)
             End With
 
             ' 中断要求を初期化
@@ -804,12 +804,12 @@ Partial Public Class ProcessingInputForm
 
             With m_MacNew
 
-                .KAISYA_CD = GlobalSettings.gstrKaiCd
+                .KAISYA_CD = FK01.gstrKaiCd
 
                 ' 決算年月日の算出
                 Dim strDenYmd As String = txtDenYmd.Text
                 Dim strKessanYmd As String = ""
-                intResult = GlobalSettings.FK01_CalcKessanYmd(strDenYmd, strKessanYmd)
+                intResult = FK01.FK01_CalcKessanYmd(strDenYmd, strKessanYmd)
                 ' Only -100 has its own message. Any other nonzero result returns an error with
                 ' PO_ErrMsg left empty.
                 If intResult <> 0 Then
@@ -828,16 +828,16 @@ Partial Public Class ProcessingInputForm
 
                 ' 加工区分
                 If radKakouFl_Irai.Checked Then
-                    .KAKOU_FL = CostDefinitions.genmMacFl.Irai
+                    .KAKOU_FL = FKDef.genmMacFl.Irai
                 Else
-                    .KAKOU_FL = CostDefinitions.genmMacFl.Jisseki
+                    .KAKOU_FL = FKDef.genmMacFl.Jisseki
                 End If
 
                 ' 材料種別区分
                 If InventoryTypeOwnRadio.Checked Then
-                    .ZAI_SYU_FL = CostDefinitions.genmZaiSyuFl.Jisya
+                    .ZAI_SYU_FL = FKDef.genmZaiSyuFl.Jisya
                 Else
-                    .ZAI_SYU_FL = CostDefinitions.genmZaiSyuFl.Chin
+                    .ZAI_SYU_FL = FKDef.genmZaiSyuFl.Chin
                 End If
 
                 .KAKOUSYU_CD = Trim(txtKakouSyuCd.Text)
@@ -873,9 +873,9 @@ Partial Public Class ProcessingInputForm
 
                 ' スクラップ
                 If chkScrapKinGenkaMinus.Checked Then
-                    .SCRAP_FL = CostDefinitions.genmScrapFl.Scrap
+                    .SCRAP_FL = FKDef.genmScrapFl.Scrap
                 Else
-                    .SCRAP_FL = CostDefinitions.genmScrapFl.None
+                    .SCRAP_FL = FKDef.genmScrapFl.None
                 End If
 
                 If chkScrapJurGenkaPlus.Checked Then
@@ -890,7 +890,7 @@ Partial Public Class ProcessingInputForm
                 .SCRAP_JUR = CDec(lblTotal_ScrapJur.Text)
                 .SCRAP_GENTANKA = txtScrapGentanka.Value.Value
                 .SCRAP_GENKA = txtScrapGenka.Value.Value
-                .INPMAN = GlobalSettings.gstrInpMan
+                .INPMAN = FK01.gstrInpMan
 
                 ' 更新指示
                 Select Case m_Mode

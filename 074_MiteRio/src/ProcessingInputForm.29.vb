@@ -1,5 +1,5 @@
 Partial Public Class ProcessingInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "定数定義"
 
@@ -209,7 +209,7 @@ Partial Public Class ProcessingInputForm
                 typMeisai.DENKU_RM = SpdComm.GetCellValue_String(spd1_Main, i + m_SpdInfo.Fld(1).Dan, m_SpdInfo.Fld(1).Retu)
 
                 '電区コードのインデックスを取得
-                VoucherCategories.FK07_GetDenkuIdx(m_DenkuMac, typMeisai.DENKU_CD)
+                FK07.FK07_GetDenkuIdx(m_DenkuMac, typMeisai.DENKU_CD)
 
                 '群№
                 typMeisai.GROUP_NO = SpdComm.GetCellValue_Integer(spd1_Main, i + m_SpdInfo.Fld(5).Dan, m_SpdInfo.Fld(5).Retu)
@@ -232,7 +232,7 @@ Partial Public Class ProcessingInputForm
                 '規格
                 typMeisai.KIKAKU = SpdComm.GetCellValue_String(spd1_Main, i + m_SpdInfo.Fld(7).Dan, m_SpdInfo.Fld(7).Retu)
                 '倉庫を使用する場合
-                If gunyUSE_SOUKO = genmKyokaKbn.Allowed Then
+                If gunyUSE_SOUKO = genmKyokaKbn.Ari Then
                     '倉庫コード
                     typMeisai.SOUKO_CD = SpdComm.GetCellValue_String(spd1_Main, i + m_SpdInfo.Fld(18).Dan, m_SpdInfo.Fld(18).Retu)
                     '倉庫略称
@@ -301,7 +301,7 @@ Partial Public Class ProcessingInputForm
                     End If
                     ' Rounding uses the rounding flag of the loaded item. For a new row it uses
                     ' whatever Initialize set.
-                    typMeisai.SUR_GENTANKA = CType(CommonCalc.COM07_RoundDecimal(typMeisai.SUR_GENTANKA, 8, typMeisai.Hin_KNG_HSU_FL, False), Decimal)
+                    typMeisai.SUR_GENTANKA = CType(Com07.COM07_RoundDecimal(typMeisai.SUR_GENTANKA, 8, typMeisai.Hin_KNG_HSU_FL, False), Decimal)
                     typMeisai.JUR_GENTANKA = typMeisai.GENTANKA
                 Else
                     ' In every other class, GENTANKA is the piece unit price and the weight unit
@@ -312,7 +312,7 @@ Partial Public Class ProcessingInputForm
                     Else
                         typMeisai.JUR_GENTANKA = typMeisai.GENKA / typMeisai.JUR
                     End If
-                    typMeisai.JUR_GENTANKA = CType(CommonCalc.COM07_RoundDecimal(typMeisai.JUR_GENTANKA, 8, typMeisai.Hin_KNG_HSU_FL, False), Decimal)
+                    typMeisai.JUR_GENTANKA = CType(Com07.COM07_RoundDecimal(typMeisai.JUR_GENTANKA, 8, typMeisai.Hin_KNG_HSU_FL, False), Decimal)
 
                 End If
                 '入力マン

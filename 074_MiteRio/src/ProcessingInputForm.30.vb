@@ -5,7 +5,7 @@ Imports FarPoint.Win.Spread.CellType
 Imports FarPoint.Win.Spread.Model
 
 Partial Public Class ProcessingInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 
     '************************************************************************************************
@@ -142,7 +142,7 @@ Partial Public Class ProcessingInputForm
                     ' match date order, the bounds and the box text must share one fixed-width
                     ' format.
                     PO_FocusCtl = txtDenYmd
-                    PO_ErrMsg = "伝票日付には、入力可能年月日自(" & DateFormatter.ToYMDFormat(gunyINP_MIN_YMD, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD) & ")以降の日付のみ入力可能です。"
+                    PO_ErrMsg = "伝票日付には、入力可能年月日自(" & Com06.ToYMDFormat(gunyINP_MIN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")以降の日付のみ入力可能です。"
                     GoTo ERR_GET
                 End If
                 ' The finish date is checked against the same bounds, but only when the result
@@ -150,7 +150,7 @@ Partial Public Class ProcessingInputForm
                 If radKakouFl_Jisseki.Checked = True Then
                     If gunyINP_MIN_YMD > txtFinYmd.Text Then
                         PO_FocusCtl = txtFinYmd
-                        PO_ErrMsg = "加工完成日には、入力可能年月日自(" & DateFormatter.ToYMDFormat(gunyINP_MIN_YMD, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD) & ")以降の日付のみ入力可能です。"
+                        PO_ErrMsg = "加工完成日には、入力可能年月日自(" & Com06.ToYMDFormat(gunyINP_MIN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")以降の日付のみ入力可能です。"
                         GoTo ERR_GET
                     End If
 
@@ -164,13 +164,13 @@ Partial Public Class ProcessingInputForm
 
                 If txtDenYmd.Text > gunyINP_MAX_YMD Then
                     PO_FocusCtl = txtDenYmd
-                    PO_ErrMsg = "伝票日付には、入力可能年月日至(" & DateFormatter.ToYMDFormat(gunyINP_MAX_YMD, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD) & ")以下の日付のみ入力可能です。"
+                    PO_ErrMsg = "伝票日付には、入力可能年月日至(" & Com06.ToYMDFormat(gunyINP_MAX_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")以下の日付のみ入力可能です。"
                     GoTo ERR_GET
                 End If
                 If radKakouFl_Jisseki.Checked = True Then
                     If txtFinYmd.Text > gunyINP_MAX_YMD Then
                         PO_FocusCtl = txtFinYmd
-                        PO_ErrMsg = "加工完成日には、入力可能年月日至(" & DateFormatter.ToYMDFormat(gunyINP_MAX_YMD, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD) & ")以下の日付のみ入力可能です。"
+                        PO_ErrMsg = "加工完成日には、入力可能年月日至(" & Com06.ToYMDFormat(gunyINP_MAX_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")以下の日付のみ入力可能です。"
                         GoTo ERR_GET
                     End If
                 End If
@@ -243,7 +243,7 @@ Partial Public Class ProcessingInputForm
 
 
                 '在庫管理要否＝要、だが倉庫が未入力なら
-                If m_ZaiInfoLst(i).Hin_ZAIKO_YOUHI = StockNeedFlag.Need And Trim(m_ZaiInfoLst(i).SOUKO_CD) = "" Then
+                If m_ZaiInfoLst(i).Hin_ZAIKO_YOUHI = genmZaikoYouhi.Need And Trim(m_ZaiInfoLst(i).SOUKO_CD) = "" Then
                     Select Case i
                         Case 0
                             PO_FocusCtl = txtZai_SoukoCd_1
@@ -621,7 +621,7 @@ Partial Public Class ProcessingInputForm
                     End If
 
                     '--------商品が在庫管理商品なのに倉庫コードの入力がない場合
-                    If GlobalSettings.gunyUSE_SOUKO = genmKyokaKbn.Allowed AndAlso m_MacNew.DetailLines(i).Hin_ZAIKO_YOUHI = StockNeedFlag.Need AndAlso m_MacNew.DetailLines(i).SOUKO_CD.Trim() = "" Then
+                    If FK01.gunyUSE_SOUKO = genmKyokaKbn.Ari AndAlso m_MacNew.DetailLines(i).Hin_ZAIKO_YOUHI = genmZaikoYouhi.Need AndAlso m_MacNew.DetailLines(i).SOUKO_CD.Trim() = "" Then
 
                         With m_SpdInfo.Fld(18)
 
@@ -635,7 +635,7 @@ Partial Public Class ProcessingInputForm
                     End If
 
                     '--------LOT管理要否が要でないのにLOT商品が指定されている場合
-                    If m_MacNew.DetailLines(i).Hin_LOT_FL = genmLotFl.LOT AndAlso GlobalSettings.gunyLOT_YOUHI <> genmLotYouhi.Need Then
+                    If m_MacNew.DetailLines(i).Hin_LOT_FL = genmLotFl.LOT AndAlso FK01.gunyLOT_YOUHI <> genmLotYouhi.Need Then
 
                         With m_SpdInfo.Fld(4)
 
@@ -668,7 +668,7 @@ Partial Public Class ProcessingInputForm
                     ' Stock on detail lines is checked only when all of these hold: warehouses are
                     ' in use, a warehouse is entered, stock checking is on, and the slip is
                     ' entered as a result.
-                    If GlobalSettings.gunyUSE_SOUKO = genmKyokaKbn.Allowed AndAlso Trim(m_MacNew.DetailLines(i).SOUKO_CD) <> "" AndAlso GlobalSettings.gunyCHECK_ZAIKO <> 0 AndAlso radKakouFl_Jisseki.Checked Then
+                    If FK01.gunyUSE_SOUKO = genmKyokaKbn.Ari AndAlso Trim(m_MacNew.DetailLines(i).SOUKO_CD) <> "" AndAlso FK01.gunyCHECK_ZAIKO <> 0 AndAlso radKakouFl_Jisseki.Checked Then
 
                         '在庫存在チェック
                         With m_MacNew.DetailLines(i)

@@ -5,7 +5,7 @@ Imports System.Data.SqlClient
 Imports System.Threading
 
 Partial Public Class ProcessingInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '---------------------------------------------------------------------------
     ' 画面内で使う定数
@@ -90,14 +90,14 @@ Partial Public Class ProcessingInputForm
                         ' lot number and product, and only for lot-managed lines with DENKU_CD
                         ' K13.
                         If Bd_N.MEI_SEQ = Bd_O.MEI_SEQ AndAlso
-                            Bd_N.Hin_LOT_FL = CostDefinitions.genmLotFl.LOT AndAlso
+                            Bd_N.Hin_LOT_FL = FKDef.genmLotFl.LOT AndAlso
                             Bd_N.DENKU_CD = "K13" AndAlso
                                 Bd_N.LOT_RENBAN = Bd_O.LOT_RENBAN AndAlso
                                     Bd_N.HIN_CD = Bd_O.HIN_CD Then
                             ' The check covers only Jisseki slips whose lot already shows use,
                             ' meaning the five Lot*Cnt counts sum to nonzero. Example: counts 0,
                             ' 2, 0, 0, 0 sum to 2, so the cost is compared.
-                            If m_MacNew.KAKOU_FL = CostDefinitions.genmMacFl.Jisseki AndAlso
+                            If m_MacNew.KAKOU_FL = FKDef.genmMacFl.Jisseki AndAlso
                                 (Bd_N.LotUriCnt + Bd_N.LotNskCnt + Bd_N.LotPrdCnt + Bd_N.LotCutCnt + Bd_N.LotMacCnt) <> 0 Then
                                 ' With G_TANKA_KBN "K" the new GENTANKA is compared with the old
                                 ' JUR_GENTANKA; any other value compares it with the old
@@ -287,7 +287,7 @@ Partial Public Class ProcessingInputForm
             Me.Show()
 
             '起動コマンドライン生成
-            Call PathHelper.Com05_PathBuild(FK01.gstrExeDirNm, C_MAC_SIJISYO_EXENAME,
+            Call Com05.Com05_PathBuild(FK01.gstrExeDirNm, C_MAC_SIJISYO_EXENAME,
                                m_BgKick.ExeFullPath)
             ' Arguments are separated by single spaces, so no part may contain a space. In order
             ' they are gstrKaiCd, gstrInpMan, gstrTanmatu, gstrTanmatuName, this window handle as
@@ -517,7 +517,7 @@ Partial Public Class ProcessingInputForm
                                 m_KjnDate.DefaultDenYmd = m_MacNew.DEN_YMD
                                 m_Target.DATA_NO = 0
                             End If
-                            If m_Saiban.SAIBANHOU = CostDefinitions.genmSaibanHou.Nyuryoku Then
+                            If m_Saiban.SAIBANHOU = FKDef.genmSaibanHou.Nyuryoku Then
                                 'フォーカスを伝票Ｎｏに移す
                                 m_BgKousin.FocusCtl = txtDenNo
                             Else
@@ -789,7 +789,7 @@ Partial Public Class ProcessingInputForm
         '＜説明＞ 画面コピー
         Dim strErrMsg As String = ""
         Try
-            ExcelExporter.SaveFormToExcel(Me, strErrMsg)
+            Com12.SaveFormToExcel(Me, strErrMsg)
         Catch ex As Exception
             Dim st As New StackTrace()
             Dim sf As StackFrame = st.GetFrame(0)

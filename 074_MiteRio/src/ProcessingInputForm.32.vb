@@ -3,7 +3,7 @@ Option Explicit On
 Imports FarPoint.Win.Spread
 
 Partial Public Class ProcessingInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "構造体定義"
 
@@ -43,7 +43,7 @@ Partial Public Class ProcessingInputForm
 
             ' The font size is saved under "FormFontSize" for "D65". ReadUnyo_Settei reads the
             ' same key back, so both names must match.
-            Call GlobalSettings.FK01_WriteUnyoInfo("D65", GlobalSettings.gstrInpMan, "FormFontSize", CStr(Me.Font.Size), "", True, True, "", "", "", "")
+            Call FK01.FK01_WriteUnyoInfo("D65", FK01.gstrInpMan, "FormFontSize", CStr(Me.Font.Size), "", True, True, "", "", "", "")
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
             strErrMsg = ex.Message & vbNewLine & vbNewLine & st.GetMethod.ReflectedType.ToString & vbNewLine & st.GetMethod.Name
@@ -70,8 +70,8 @@ Partial Public Class ProcessingInputForm
             ' Turning the flag off and blanking the stored widths together drop the saved layout.
             ' The defaults only appear after the screen is reopened, as the message says.
             m_saveSpdWidth = False
-            Dim IniFull As String = GlobalSettings.gstrMyPgIniFullPath
-            PathHelper.Com05_IniSet(IniFull, Me.Name, "spdWidth", "")
+            Dim IniFull As String = FK01.gstrMyPgIniFullPath
+            Com05.Com05_IniSet(IniFull, Me.Name, "spdWidth", "")
 
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
@@ -92,13 +92,13 @@ Partial Public Class ProcessingInputForm
     Private Sub ReadUnyo_Settei()
 
         Dim strErrMsg As String = ""
-        Dim bytUnyo As New List(Of GlobalSettings.gtypUnyoInfo)
+        Dim bytUnyo As New List(Of FK01.gtypUnyoInfo)
 
         Try
             '表示設定
             With MDL_Main.g_Settei
                 '運用区分取得
-                Call GlobalSettings.FK01_GetUnyoInfo("D65", GlobalSettings.gstrInpMan, "", bytUnyo, strErrMsg)
+                Call FK01.FK01_GetUnyoInfo("D65", FK01.gstrInpMan, "", bytUnyo, strErrMsg)
                 ' Keys other than FormFontSize are ignored. With no such key, FromFontSize is left
                 ' unchanged. A value that is not numeric makes CSng throw, and the error is shown
                 ' in Finally.
@@ -130,7 +130,7 @@ Partial Public Class ProcessingInputForm
     ''' </summary>
     Private Function ShowZaikoItiran(ByVal PI_FirstRow As Integer, ByVal PI_CanSelect As Boolean) As Integer
 
-        Dim PD_SDEN_NYK_FL As CostDefinitions.genmNyuukaFl
+        Dim PD_SDEN_NYK_FL As FKDef.genmNyuukaFl
         ' -255 is returned only when an exception was caught. 0 also means the dialog was closed
         ' without a selection.
         Dim ret As Integer = -255
@@ -144,7 +144,7 @@ Partial Public Class ProcessingInputForm
         Dim OneData As New FK13_ZAIKO.typZaikoCalcInfo
 
         Try
-            Call GlobalSettings.gcnnMain.GetSvrTime(True)
+            Call FK01.gcnnMain.GetSvrTime(True)
             With FK13_ZAIKO.m_ZaikoInfo
                 Call .Initialize()
 
@@ -209,11 +209,11 @@ Partial Public Class ProcessingInputForm
                         ' Only rows with the same item code as the current row qualify. Rows whose
                         ' Fld(0) check is on qualify only when PD_SDEN_NYK_FL is All.
                         If (Flg = False AndAlso FK13_ZAIKO.m_ZaikoInfo.HIN_CD = OneData.HIN_CD) Or
-                            (Flg = True AndAlso FK13_ZAIKO.m_ZaikoInfo.HIN_CD = OneData.HIN_CD AndAlso PD_SDEN_NYK_FL = CostDefinitions.genmNyuukaFl.All) Then
+                            (Flg = True AndAlso FK13_ZAIKO.m_ZaikoInfo.HIN_CD = OneData.HIN_CD AndAlso PD_SDEN_NYK_FL = FKDef.genmNyuukaFl.All) Then
 
                             ' When gunyYUKOUZAIKO_KBN is 0, both YUKO fields are zeroed for every
                             ' listed row.
-                            If GlobalSettings.gunyYUKOUZAIKO_KBN = 0 Then
+                            If FK01.gunyYUKOUZAIKO_KBN = 0 Then
                                 OneData.YUKO_INSU = 0
                                 OneData.YUKO_JUR = 0
                             End If

@@ -8,7 +8,7 @@ Imports LornefenCom.SpdComm
 Imports LornefenCom.SpdComm2
 
 Partial Public Class ProcessingInputForm
-    Inherits MiteRio.CommonFormBase
+    Inherits FRM_COM01_001
 
     '商品明細列の'在庫'項目開始列
 
@@ -183,7 +183,7 @@ Partial Public Class ProcessingInputForm
 
                 ds = New DataSet
                 'LOTの現在数量を取得する
-                intRecCnt = LotInputs.GetOneLotZaiko(PI_LotRenban, decLotQty_Kei1Meisai_Insu, decLotQty_Kei1Meisai_Jur, _
+                intRecCnt = FK13Lot.GetOneLotZaiko(PI_LotRenban, decLotQty_Kei1Meisai_Insu, decLotQty_Kei1Meisai_Jur, _
                                                                  PO_ErrMsg, "K", m_Target.DATA_NO)
                 If intRecCnt < 0 Then
                     Return intRtn
@@ -338,7 +338,7 @@ Partial Public Class ProcessingInputForm
     ''' <param name="PO_ErrMsg">エラーメッセージ</param>
     ''' <returns>0:正常、15:NODATA、100:該当行複数あり、-255:読み込み失敗</returns>
     ''' <remarks>LOT番号から、必要なLOT情報を検索するメソッド</remarks>
-    Private Function GetLotRrenban(ByVal PI_FirstRow As Integer, ByVal PI_ZaiInput As Boolean, ByVal PI_LOT_NO As String, ByRef PO_LotInfo As LotInputs.gtypFK13SelLot, _
+    Private Function GetLotRrenban(ByVal PI_FirstRow As Integer, ByVal PI_ZaiInput As Boolean, ByVal PI_LOT_NO As String, ByRef PO_LotInfo As FK13Lot.gtypFK13SelLot, _
                                    ByRef PO_ErrMsg As String) As Integer
 
         Dim intRtn As Integer = -255

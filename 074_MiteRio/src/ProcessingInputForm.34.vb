@@ -5,7 +5,7 @@ Imports System.Runtime.InteropServices
 Imports System.Data.OleDb
 
 Partial Public Class ProcessingInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '============================================================================
     '   定数、変数定義
@@ -35,28 +35,28 @@ Partial Public Class ProcessingInputForm
                                 ' keep the control's default behaviour on the edge lines.
                                 If (intTabIndex - C_ZAIFIELD_COLS - 1) = ctl.TabIndex Then
                                     e.Handled = True
-                                    CommonFocus.SetFocusToNextControl(Me, ctl, Not e.Shift, ctl.TabStop, True)
+                                    Com09.SetFocusToNextControl(Me, ctl, Not e.Shift, ctl.TabStop, True)
                                 End If
                             Next
                         Case "txtZai_HinCd_3"
                             For Each ctl As Control In StockPanel.Controls
                                 If (intTabIndex - C_ZAIFIELD_COLS - 1) = ctl.TabIndex Then
                                     e.Handled = True
-                                    CommonFocus.SetFocusToNextControl(Me, ctl, Not e.Shift, ctl.TabStop, True)
+                                    Com09.SetFocusToNextControl(Me, ctl, Not e.Shift, ctl.TabStop, True)
                                 End If
                             Next
                         Case "txtZai_HinCd_4"
                             For Each ctl As Control In StockPanel.Controls
                                 If (intTabIndex - C_ZAIFIELD_COLS - 1) = ctl.TabIndex Then
                                     e.Handled = True
-                                    CommonFocus.SetFocusToNextControl(Me, ctl, Not e.Shift, ctl.TabStop, True)
+                                    Com09.SetFocusToNextControl(Me, ctl, Not e.Shift, ctl.TabStop, True)
                                 End If
                             Next
                         Case "txtZai_HinCd_5"
                             For Each ctl As Control In StockPanel.Controls
                                 If (intTabIndex - C_ZAIFIELD_COLS - 1) = ctl.TabIndex Then
                                     e.Handled = True
-                                    CommonFocus.SetFocusToNextControl(Me, ctl, Not e.Shift, ctl.TabStop, True)
+                                    Com09.SetFocusToNextControl(Me, ctl, Not e.Shift, ctl.TabStop, True)
                                 End If
                             Next
                     End Select
@@ -66,38 +66,38 @@ Partial Public Class ProcessingInputForm
                             For Each ctl As Control In StockPanel.Controls
                                 If (intTabIndex + C_ZAIFIELD_COLS - 1) = ctl.TabIndex Then
                                     e.Handled = True
-                                    CommonFocus.SetFocusToNextControl(Me, ctl, Not e.Shift, ctl.TabStop, True)
+                                    Com09.SetFocusToNextControl(Me, ctl, Not e.Shift, ctl.TabStop, True)
                                 End If
                             Next
                         Case "txtZai_HinCd_2"
                             For Each ctl As Control In StockPanel.Controls
                                 If (intTabIndex + C_ZAIFIELD_COLS - 1) = ctl.TabIndex Then
                                     e.Handled = True
-                                    CommonFocus.SetFocusToNextControl(Me, ctl, Not e.Shift, ctl.TabStop, True)
+                                    Com09.SetFocusToNextControl(Me, ctl, Not e.Shift, ctl.TabStop, True)
                                 End If
                             Next
                         Case "txtZai_HinCd_3"
                             For Each ctl As Control In StockPanel.Controls
                                 If (intTabIndex + C_ZAIFIELD_COLS - 1) = ctl.TabIndex Then
                                     e.Handled = True
-                                    CommonFocus.SetFocusToNextControl(Me, ctl, Not e.Shift, ctl.TabStop, True)
+                                    Com09.SetFocusToNextControl(Me, ctl, Not e.Shift, ctl.TabStop, True)
                                 End If
                             Next
                         Case "txtZai_HinCd_4"
                             For Each ctl As Control In StockPanel.Controls
                                 If (intTabIndex + C_ZAIFIELD_COLS - 1) = ctl.TabIndex Then
                                     e.Handled = True
-                                    CommonFocus.SetFocusToNextControl(Me, ctl, Not e.Shift, ctl.TabStop, True)
+                                    Com09.SetFocusToNextControl(Me, ctl, Not e.Shift, ctl.TabStop, True)
                                 End If
                             Next
                     End Select
                 Case Keys.Right
                     e.Handled = True
                     ' Right moves forward and Left moves back. Shift reverses either.
-                    CommonFocus.SetFocusToNextControl(Me, CType(sender, System.Windows.Forms.Control), Not e.Shift, CType(sender, System.Windows.Forms.Control).TabStop, True)
+                    Com09.SetFocusToNextControl(Me, CType(sender, System.Windows.Forms.Control), Not e.Shift, CType(sender, System.Windows.Forms.Control).TabStop, True)
                 Case Keys.Left
                     e.Handled = True
-                    CommonFocus.SetFocusToNextControl(Me, CType(sender, System.Windows.Forms.Control), e.Shift, CType(sender, System.Windows.Forms.Control).TabStop, True)
+                    Com09.SetFocusToNextControl(Me, CType(sender, System.Windows.Forms.Control), e.Shift, CType(sender, System.Windows.Forms.Control).TabStop, True)
                 Case Keys.Enter
                     GoTo Tag_txtZai_Hin_Validating
                 Case Keys.Prior, Keys.Next, Keys.End, Keys.Home
@@ -110,19 +110,19 @@ Partial Public Class ProcessingInputForm
                         ' The setting decides the search's initial condition: the staff member's
                         ' division or the supplier code on the form. With any other value, both
                         ' stay as set by Initialize.
-                        If GlobalSettings.gunyKNSK_INIT_SIR_HIN = CostDefinitions.genmKnskInitSirHin.TanJigyou Then
+                        If FK01.gunyKNSK_INIT_SIR_HIN = FKDef.genmKnskInitSirHin.TanJigyou Then
                             WK_KNSK_INIT.JigyouCd = m_Tanto.JIGYOU_CD
-                        ElseIf GlobalSettings.gunyKNSK_INIT_SIR_HIN = CostDefinitions.genmKnskInitSirHin.Sirsk Then
+                        ElseIf FK01.gunyKNSK_INIT_SIR_HIN = FKDef.genmKnskInitSirHin.Sirsk Then
                             WK_KNSK_INIT.SirskCd = txtSirskCd.Text
                         End If
-                        StaffData.gusrFK02_HinCdTop = WK_HIN_CD_TOP_KEEP
-                        If StaffData.FK02_Search_Hin(tmpSrc.Text, True, StaffData.StaffUsageFilter.SiyoOn, "", WK_KNSK_INIT.SirskCd, WK_KNSK_INIT.JigyouCd, 0, 1, 3, 0, 0, 0, 0) = 0 Then
+                        FK02.gusrFK02_HinCdTop = WK_HIN_CD_TOP_KEEP
+                        If FK02.FK02_Search_Hin(tmpSrc.Text, True, FK02.FK02Siyokbn.SiyoOn, "", WK_KNSK_INIT.SirskCd, WK_KNSK_INIT.JigyouCd, 0, 1, 3, 0, 0, 0, 0) = 0 Then
                             ' Tag holds the line's index in m_ZaiInfoLst. The line is loaded into
                             ' _currentStockLine, updated by the helper, then stored back at the
                             ' same index, so the list keeps the result whether the element is
                             ' copied or shared.
                             _currentStockLine = m_ZaiInfoLst(CInt(tmpSrc.Tag))
-                            Zai_Input_On_HinCd(CInt(tmpSrc.Tag), StaffData.gusrFK02_Hin)
+                            Zai_Input_On_HinCd(CInt(tmpSrc.Tag), FK02.gusrFK02_Hin)
                             m_ZaiInfoLst(CInt(tmpSrc.Tag)) = _currentStockLine
 
                             SetZaiField_to_ZaiInfoList(CInt(tmpSrc.Tag))
@@ -139,7 +139,7 @@ Tag_txtZai_Hin_Validating:
         ' event that fires when focus leaves skips a second lookup.
         Call txtZai_Hin_Validating(sender, Nothing)
         e.Handled = True
-        CommonFocus.SetFocusToNextControl(Me, CType(sender, System.Windows.Forms.Control), Not e.Shift, CType(sender, System.Windows.Forms.Control).TabStop, True)
+        Com09.SetFocusToNextControl(Me, CType(sender, System.Windows.Forms.Control), Not e.Shift, CType(sender, System.Windows.Forms.Control).TabStop, True)
 
     End Sub
     Private Sub txtZai_Hin_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtZai_HinCd_1.Validating, txtZai_HinCd_2.Validating, txtZai_HinCd_3.Validating _
@@ -150,9 +150,9 @@ Tag_txtZai_Hin_Validating:
             If tmpSrc.Text <> "" Then
                 ' A typed code is checked with SiyoAll and no supplier or division filter, unlike
                 ' F4, which lists only SiyoOn entries under the initial conditions.
-                If StaffData.FK02_Search_Hin(tmpSrc.Text, False, StaffData.StaffUsageFilter.SiyoAll, "", "", "", 0, 0, 0, 0, 0, 0, 0) = 0 Then
+                If FK02.FK02_Search_Hin(tmpSrc.Text, False, FK02.FK02Siyokbn.SiyoAll, "", "", "", 0, 0, 0, 0, 0, 0, 0) = 0 Then
                     _currentStockLine = m_ZaiInfoLst(CInt(tmpSrc.Tag))
-                    Zai_Input_On_HinCd(CInt(tmpSrc.Tag), StaffData.gusrFK02_Hin)
+                    Zai_Input_On_HinCd(CInt(tmpSrc.Tag), FK02.gusrFK02_Hin)
                     m_ZaiInfoLst(CInt(tmpSrc.Tag)) = _currentStockLine
 
                     SetZaiField_to_ZaiInfoList(CInt(tmpSrc.Tag))
@@ -204,28 +204,28 @@ Tag_txtZai_Hin_Validating:
                             For Each ctl As Control In StockPanel.Controls
                                 If (intTabIndex - C_ZAIFIELD_COLS - 1) = ctl.TabIndex Then
                                     e.Handled = True
-                                    CommonFocus.SetFocusToNextControl(Me, ctl, Not e.Shift, ctl.TabStop, True)
+                                    Com09.SetFocusToNextControl(Me, ctl, Not e.Shift, ctl.TabStop, True)
                                 End If
                             Next
                         Case "txtZai_SoukoCd_3"
                             For Each ctl As Control In StockPanel.Controls
                                 If (intTabIndex - C_ZAIFIELD_COLS - 1) = ctl.TabIndex Then
                                     e.Handled = True
-                                    CommonFocus.SetFocusToNextControl(Me, ctl, Not e.Shift, ctl.TabStop, True)
+                                    Com09.SetFocusToNextControl(Me, ctl, Not e.Shift, ctl.TabStop, True)
                                 End If
                             Next
                         Case "txtZai_SoukoCd_4"
                             For Each ctl As Control In StockPanel.Controls
                                 If (intTabIndex - C_ZAIFIELD_COLS - 1) = ctl.TabIndex Then
                                     e.Handled = True
-                                    CommonFocus.SetFocusToNextControl(Me, ctl, Not e.Shift, ctl.TabStop, True)
+                                    Com09.SetFocusToNextControl(Me, ctl, Not e.Shift, ctl.TabStop, True)
                                 End If
                             Next
                         Case "txtZai_SoukoCd_5"
                             For Each ctl As Control In StockPanel.Controls
                                 If (intTabIndex - C_ZAIFIELD_COLS - 1) = ctl.TabIndex Then
                                     e.Handled = True
-                                    CommonFocus.SetFocusToNextControl(Me, ctl, Not e.Shift, ctl.TabStop, True)
+                                    Com09.SetFocusToNextControl(Me, ctl, Not e.Shift, ctl.TabStop, True)
                                 End If
                             Next
                     End Select
@@ -239,19 +239,19 @@ Tag_txtZai_Hin_Validating:
                                     ' code is filled. Any other anchor must be enabled. e.Handled
                                     ' is not set here.
                                     If (ctl.Name = "txtZai_HinCd_2" Or ctl.Name = "txtZai_HinCd_3" Or ctl.Name = "txtZai_HinCd_4" Or ctl.Name = "txtZai_HinCd_5") AndAlso ctl.Text <> "" Then
-                                        CommonFocus.SetFocusToNextControl(Me, ctl, Not e.Shift, ctl.TabStop, True)
+                                        Com09.SetFocusToNextControl(Me, ctl, Not e.Shift, ctl.TabStop, True)
                                     ElseIf Not (ctl.Name = "txtZai_HinCd_2" Or ctl.Name = "txtZai_HinCd_3" Or ctl.Name = "txtZai_HinCd_4" Or ctl.Name = "txtZai_HinCd_5") AndAlso ctl.Enabled Then
-                                        CommonFocus.SetFocusToNextControl(Me, ctl, Not e.Shift, ctl.TabStop, True)
+                                        Com09.SetFocusToNextControl(Me, ctl, Not e.Shift, ctl.TabStop, True)
                                     End If
                                 End If
                             Next
                     End Select
                 Case Keys.Right
                     e.Handled = True
-                    CommonFocus.SetFocusToNextControl(Me, CType(sender, System.Windows.Forms.Control), Not e.Shift, CType(sender, System.Windows.Forms.Control).TabStop, True)
+                    Com09.SetFocusToNextControl(Me, CType(sender, System.Windows.Forms.Control), Not e.Shift, CType(sender, System.Windows.Forms.Control).TabStop, True)
                 Case Keys.Left
                     e.Handled = True
-                    CommonFocus.SetFocusToNextControl(Me, CType(sender, System.Windows.Forms.Control), e.Shift, CType(sender, System.Windows.Forms.Control).TabStop, True)
+                    Com09.SetFocusToNextControl(Me, CType(sender, System.Windows.Forms.Control), e.Shift, CType(sender, System.Windows.Forms.Control).TabStop, True)
                 Case Keys.Enter
                     GoTo Tag_txtZai_HinCd_Validating
                 Case Keys.Prior, Keys.Next, Keys.End, Keys.Home
@@ -261,9 +261,9 @@ Tag_txtZai_Hin_Validating:
                         e.Handled = True
                         ' The F4 warehouse search is limited to the staff member's JIGYOU_CD,
                         ' while the typed-code check passes an empty filter.
-                        If StaffData.FK02_Search_Souko(tmpSrc.Text, True, StaffData.StaffUsageFilter.SiyoOn, m_Tanto.JIGYOU_CD) = 0 Then
+                        If FK02.FK02_Search_Souko(tmpSrc.Text, True, FK02.FK02Siyokbn.SiyoOn, m_Tanto.JIGYOU_CD) = 0 Then
                             _currentStockLine = m_ZaiInfoLst(CInt(tmpSrc.Tag))
-                            Zai_Input_On_SoukoCd(CInt(tmpSrc.Tag), StaffData.gusrFK02_Souko)
+                            Zai_Input_On_SoukoCd(CInt(tmpSrc.Tag), FK02.gusrFK02_Souko)
                             m_ZaiInfoLst(CInt(tmpSrc.Tag)) = _currentStockLine
 
                             SetZaiField_to_ZaiInfoList(CInt(tmpSrc.Tag))
@@ -278,7 +278,7 @@ Tag_txtZai_Hin_Validating:
 Tag_txtZai_HinCd_Validating:
 
         e.Handled = True
-        CommonFocus.SetFocusToNextControl(Me, CType(sender, System.Windows.Forms.Control), Not e.Shift, CType(sender, System.Windows.Forms.Control).TabStop, True)
+        Com09.SetFocusToNextControl(Me, CType(sender, System.Windows.Forms.Control), Not e.Shift, CType(sender, System.Windows.Forms.Control).TabStop, True)
 
     End Sub
     Private Sub txtZai_SoukoCd_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtZai_SoukoCd_1.Validating, txtZai_SoukoCd_2.Validating, txtZai_SoukoCd_3.Validating _
@@ -287,22 +287,22 @@ Tag_txtZai_HinCd_Validating:
 
         If tmpSrc.Modified Then
             If tmpSrc.Text <> "" Then
-                If StaffData.FK02_Search_Souko(tmpSrc.Text, False, StaffData.StaffUsageFilter.SiyoAll, "") = 0 Then
+                If FK02.FK02_Search_Souko(tmpSrc.Text, False, FK02.FK02Siyokbn.SiyoAll, "") = 0 Then
                     _currentStockLine = m_ZaiInfoLst(CInt(tmpSrc.Tag))
-                    Zai_Input_On_SoukoCd(CInt(tmpSrc.Tag), StaffData.gusrFK02_Souko)
+                    Zai_Input_On_SoukoCd(CInt(tmpSrc.Tag), FK02.gusrFK02_Souko)
                     m_ZaiInfoLst(CInt(tmpSrc.Tag)) = _currentStockLine
 
                     SetZaiField_to_ZaiInfoList(CInt(tmpSrc.Tag))
                 Else
                     _currentStockLine = m_ZaiInfoLst(CInt(tmpSrc.Tag))
-                    Zai_Input_On_SoukoCd(CInt(tmpSrc.Tag), StaffData.gusrFK02_Souko)
+                    Zai_Input_On_SoukoCd(CInt(tmpSrc.Tag), FK02.gusrFK02_Souko)
                     m_ZaiInfoLst(CInt(tmpSrc.Tag)) = _currentStockLine
 
                     SetZaiField_to_ZaiInfoList(CInt(tmpSrc.Tag))
                 End If
             Else
                 _currentStockLine = m_ZaiInfoLst(CInt(tmpSrc.Tag))
-                Zai_Input_On_SoukoCd(CInt(tmpSrc.Tag), StaffData.gusrFK02_Souko)
+                Zai_Input_On_SoukoCd(CInt(tmpSrc.Tag), FK02.gusrFK02_Souko)
                 m_ZaiInfoLst(CInt(tmpSrc.Tag)) = _currentStockLine
 
                 SetZaiField_to_ZaiInfoList(CInt(tmpSrc.Tag))
@@ -328,7 +328,7 @@ Tag_txtZai_HinCd_Validating:
     Private Sub txtZai_LotNo_KeyDown(sender As Object, e As KeyEventArgs) Handles txtZai_LotNo_1.KeyDown, txtZai_LotNo_2.KeyDown, txtZai_LotNo_3.KeyDown _
                                                                               , txtZai_LotNo_4.KeyDown, txtZai_LotNo_5.KeyDown
         Dim ret As Integer
-        Dim WK_SEARCH_LOT As LotInputs.gtypFK13SelLot = Nothing
+        Dim WK_SEARCH_LOT As FK13Lot.gtypFK13SelLot = Nothing
 
         Dim WK_Err_Str As String = ""
         Dim tmpSrc As Ctl_GcColorText = DirectCast(sender, Ctl_GcColorText)
@@ -344,60 +344,60 @@ Tag_txtZai_HinCd_Validating:
                                 For Each ctl As Control In StockPanel.Controls
                                     If (intTabIndex - C_ZAIFIELD_COLS - 1) = ctl.TabIndex Then
                                         e.Handled = True
-                                        CommonFocus.SetFocusToNextControl(Me, ctl, Not e.Shift, ctl.TabStop, True)
+                                        Com09.SetFocusToNextControl(Me, ctl, Not e.Shift, ctl.TabStop, True)
                                     End If
                                 Next
                             Case "txtZai_LotNo_4"
                                 For Each ctl As Control In StockPanel.Controls
                                     If (intTabIndex - C_ZAIFIELD_COLS - 1) = ctl.TabIndex Then
                                         e.Handled = True
-                                        CommonFocus.SetFocusToNextControl(Me, ctl, Not e.Shift, ctl.TabStop, True)
+                                        Com09.SetFocusToNextControl(Me, ctl, Not e.Shift, ctl.TabStop, True)
                                     End If
                                 Next
                             Case "txtZai_LotNo_5"
                                 For Each ctl As Control In StockPanel.Controls
                                     If (intTabIndex - C_ZAIFIELD_COLS - 1) = ctl.TabIndex Then
                                         e.Handled = True
-                                        CommonFocus.SetFocusToNextControl(Me, ctl, Not e.Shift, ctl.TabStop, True)
+                                        Com09.SetFocusToNextControl(Me, ctl, Not e.Shift, ctl.TabStop, True)
                                     End If
                                 Next
                             Case "txtZai_LotNo_2"
                                 e.Handled = True
-                                CommonFocus.SetFocusToNextControl(Me, Me.btnSyosai, Not e.Shift, Me.btnSyosai.TabStop, True)
+                                Com09.SetFocusToNextControl(Me, Me.btnSyosai, Not e.Shift, Me.btnSyosai.TabStop, True)
                         End Select
                     Case Keys.Down
                         Select Case .Name
                             Case "txtZai_LotNo_1"
                                 For Each ctl As Control In StockPanel.Controls
                                     ' These Down moves do not set e.Handled.
-                                    If (intTabIndex + C_ZAIFIELD_COLS - 1) = ctl.TabIndex Then CommonFocus.SetFocusToNextControl(Me, ctl, Not e.Shift, ctl.TabStop, True)
+                                    If (intTabIndex + C_ZAIFIELD_COLS - 1) = ctl.TabIndex Then Com09.SetFocusToNextControl(Me, ctl, Not e.Shift, ctl.TabStop, True)
                                 Next
                             Case "txtZai_LotNo_2"
                                 For Each ctl As Control In StockPanel.Controls
-                                    If (intTabIndex + C_ZAIFIELD_COLS - 1) = ctl.TabIndex Then CommonFocus.SetFocusToNextControl(Me, ctl, Not e.Shift, ctl.TabStop, True)
+                                    If (intTabIndex + C_ZAIFIELD_COLS - 1) = ctl.TabIndex Then Com09.SetFocusToNextControl(Me, ctl, Not e.Shift, ctl.TabStop, True)
                                 Next
                             Case "txtZai_LotNo_3"
                                 For Each ctl As Control In StockPanel.Controls
-                                    If (intTabIndex + C_ZAIFIELD_COLS - 1) = ctl.TabIndex Then CommonFocus.SetFocusToNextControl(Me, ctl, Not e.Shift, ctl.TabStop, True)
+                                    If (intTabIndex + C_ZAIFIELD_COLS - 1) = ctl.TabIndex Then Com09.SetFocusToNextControl(Me, ctl, Not e.Shift, ctl.TabStop, True)
                                 Next
                             Case "txtZai_LotNo_4"
                                 For Each ctl As Control In StockPanel.Controls
-                                    If (intTabIndex + C_ZAIFIELD_COLS - 1) = ctl.TabIndex Then CommonFocus.SetFocusToNextControl(Me, ctl, Not e.Shift, ctl.TabStop, True)
+                                    If (intTabIndex + C_ZAIFIELD_COLS - 1) = ctl.TabIndex Then Com09.SetFocusToNextControl(Me, ctl, Not e.Shift, ctl.TabStop, True)
                                 Next
                         End Select
                     Case Keys.Right
                         e.Handled = True
-                        CommonFocus.SetFocusToNextControl(Me, CType(sender, System.Windows.Forms.Control), Not e.Shift, CType(sender, System.Windows.Forms.Control).TabStop, True)
+                        Com09.SetFocusToNextControl(Me, CType(sender, System.Windows.Forms.Control), Not e.Shift, CType(sender, System.Windows.Forms.Control).TabStop, True)
                     Case Keys.Left
                         e.Handled = True
-                        CommonFocus.SetFocusToNextControl(Me, CType(sender, System.Windows.Forms.Control), e.Shift, CType(sender, System.Windows.Forms.Control).TabStop, True)
+                        Com09.SetFocusToNextControl(Me, CType(sender, System.Windows.Forms.Control), e.Shift, CType(sender, System.Windows.Forms.Control).TabStop, True)
                     Case Keys.Enter
                         GoTo Tag_txtZai_LotNo_Validating
                     Case Keys.Prior, Keys.Next, Keys.End, Keys.Home
                     Case Keys.F4
                         If tmpSrc.ReadOnly Then
                         Else
-                            WK_SEARCH_LOT = New LotInputs.gtypFK13SelLot()
+                            WK_SEARCH_LOT = New FK13Lot.gtypFK13SelLot()
 
                             e.Handled = True
                             '2011/04/06 変更START (検索ボタン表示制御)
@@ -439,7 +439,7 @@ Tag_txtZai_HinCd_Validating:
 Tag_txtZai_LotNo_Validating:
 
             e.Handled = True
-            CommonFocus.SetFocusToNextControl(Me, CType(sender, System.Windows.Forms.Control), Not e.Shift, CType(sender, System.Windows.Forms.Control).TabStop, True)
+            Com09.SetFocusToNextControl(Me, CType(sender, System.Windows.Forms.Control), Not e.Shift, CType(sender, System.Windows.Forms.Control).TabStop, True)
 
         Catch ex As Exception
 

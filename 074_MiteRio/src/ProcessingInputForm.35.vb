@@ -1,5 +1,5 @@
 Partial Public Class ProcessingInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region " メンバー定数宣言 "
 #End Region
@@ -36,7 +36,7 @@ Partial Public Class ProcessingInputForm
                             ' Return code 100 opens the stock picker. Any other non-zero code
                             ' rejects the entry outright.
                             If lngRtn = 100 Then
-                                Dim LotBox_Lot_No As LotInputs.gtypFK13SelLot = New LotInputs.gtypFK13SelLot
+                                Dim LotBox_Lot_No As FK13Lot.gtypFK13SelLot = New FK13Lot.gtypFK13SelLot
                                 '該当データなし。在庫選択画面を呼ぶ
                                 lngRtn = ShowLotZaikoBox(ctl.Tag, True, ctl.Enabled, LotBox_Lot_No, _
                                                          Trim(ctl.Text))
@@ -64,7 +64,7 @@ Partial Public Class ProcessingInputForm
                                 m_MeisaiInput_LotNo.Initialize()
                                 ctl.Text = ""
 
-                                If _currentStockLine.Hin_LOT_FL = CostDefinitions.genmLotFl.LOT Then
+                                If _currentStockLine.Hin_LOT_FL = FKDef.genmLotFl.LOT Then
                                     'LOTあり品の場合、LOT№が変わったら品コードをクリア
                                     Call Zai_Input_On_HinCd_Clear(ctl.Tag)
                                 End If

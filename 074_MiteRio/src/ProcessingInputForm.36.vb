@@ -4,7 +4,7 @@ Imports FarPoint.Win.Spread.CellType
 Imports System.Drawing
 
 Partial Public Class ProcessingInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "コントロール値変更時の処理"
 

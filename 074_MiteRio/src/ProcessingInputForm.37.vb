@@ -2,14 +2,14 @@ Option Strict Off
 Option Explicit On
 
 Partial Public Class ProcessingInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' Loads a newly chosen item into the line: names, dimensions, default warehouse, pricing
     ''' fields and costing method. Any lot is dropped, and unit weight, weight, unit price and cost
     ''' are recomputed. The quantity already on the line is kept.
     ''' </summary>
-    Private Sub Zai_Input_On_HinCd(PI_ZaiLstIndex As Integer, PI_HinStruct As StaffData.gtypHin_Rec)
+    Private Sub Zai_Input_On_HinCd(PI_ZaiLstIndex As Integer, PI_HinStruct As FK02.gtypHin_Rec)
         Dim strMessage As String = ""
 
         Try
@@ -40,7 +40,7 @@ Partial Public Class ProcessingInputForm
             AutoCalc_TaniJur(PI_HinStruct.SUNPOU_1, PI_HinStruct.SUNPOU_2,
                                 PI_HinStruct.SUNPOU_3, PI_HinStruct.SUNPOU_4,
                                 PI_HinStruct.HIJYU, PI_HinStruct.METUKE,
-                                "", 0, PI_HinStruct.JUR_KEI_FL, Definitions.genmLotFl.Normal, PI_HinStruct.TANI_JUR)
+                                "", 0, PI_HinStruct.JUR_KEI_FL, FKDef.genmLotFl.Normal, PI_HinStruct.TANI_JUR)
             _currentStockLine.TANI_JUR = PI_HinStruct.TANI_JUR
 
             ' Weight uses the line's existing INSU, so a quantity entered before the item change
@@ -79,7 +79,7 @@ Partial Public Class ProcessingInputForm
             ' Standard-cost items take the HGEN prices and all others take the ZAI prices. "K"
             ' selects the weight-based price; any other value selects the quantity-based one.
             Select Case _currentStockLine.Hin_GENKA_HOU
-                Case Definitions.genmGenkaHou.StandardCost
+                Case FKDef.genmGenkaHou.StandardCost
                     If PI_HinStruct.G_TANKA_KBN = "K" Then
                         _currentStockLine.GENTANKA = _currentStockLine.Hin_JUR_HGEN_TNK_NUKI
                     Else
@@ -152,14 +152,14 @@ Partial Public Class ProcessingInputForm
             _currentStockLine.GENKA = 0
             _currentStockLine.Kou_HIJYU = 0
             _currentStockLine.Hyo_METUKE = 0
-            _currentStockLine.Kei_JUR_KEI_FL = Definitions.genmJurKeiFl.NotNeed
+            _currentStockLine.Kei_JUR_KEI_FL = FKDef.genmJurKeiFl.NotNeed
             _currentStockLine.Hin_JIGYOU_CD = ""
-            _currentStockLine.Hin_JUR_HSU_FL = Definitions.genmJurHsuFl.MarumeJis
-            _currentStockLine.Hin_LOT_FL = Definitions.genmLotFl.Normal
-            _currentStockLine.Hin_ZAIKO_YOUHI = Definitions.StockNeedFlag.NotNeed
-            _currentStockLine.Hin_GENKA_HOU = Definitions.genmGenkaHou.StandardCost
-            _currentStockLine.Hin_SUR_KANRI_KBN = Definitions.genmSurKanriKbn.KanriSur
-            _currentStockLine.Hin_KNG_HSU_FL = Definitions.genmKngHsuFl.Down
+            _currentStockLine.Hin_JUR_HSU_FL = FKDef.genmJurHsuFl.MarumeJis
+            _currentStockLine.Hin_LOT_FL = FKDef.genmLotFl.Normal
+            _currentStockLine.Hin_ZAIKO_YOUHI = FKDef.genmZaikoYouhi.NotNeed
+            _currentStockLine.Hin_GENKA_HOU = FKDef.genmGenkaHou.StandardCost
+            _currentStockLine.Hin_SUR_KANRI_KBN = FKDef.genmSurKanriKbn.KanriSur
+            _currentStockLine.Hin_KNG_HSU_FL = FKDef.genmKngHsuFl.Down
             _currentStockLine.Hin_SUR_HGEN_TNK_NUKI = 0
             _currentStockLine.Hin_JUR_HGEN_TNK_NUKI = 0
             _currentStockLine.SurGenTnk_Standard = 0
@@ -194,7 +194,7 @@ Partial Public Class ProcessingInputForm
         End Try
     End Sub
 
-    Private Sub Zai_Input_On_SoukoCd(PI_ZaiLstIndex As Integer, PI_SoukoStruct As StaffData.gtypSouko_Rec)
+    Private Sub Zai_Input_On_SoukoCd(PI_ZaiLstIndex As Integer, PI_SoukoStruct As FK02.gtypSouko_Rec)
         Dim strMessage As String = ""
 
         Try
@@ -203,7 +203,7 @@ Partial Public Class ProcessingInputForm
 
             ' For lot-managed items, a warehouse change drops the lot and its lot prices, then
             ' Zai_Input_On_LotNo runs with the blank lot number.
-            If _currentStockLine.Hin_LOT_FL = Definitions.genmLotFl.LOT Then
+            If _currentStockLine.Hin_LOT_FL = FKDef.genmLotFl.LOT Then
                 _currentStockLine.LOT_NO = ""
                 _currentStockLine.LOT_RENBAN = 0
 
@@ -235,7 +235,7 @@ Partial Public Class ProcessingInputForm
 
         Try
             With _currentStockLine
-                If .Kei_JUR_KEI_FL = Definitions.genmJurKeiFl.NotNeed Then
+                If .Kei_JUR_KEI_FL = FKDef.genmJurKeiFl.NotNeed Then
                     'AutoCalc... in Zai_Input_On_Hincdで実施済み
                 Else
                     AutoCalc_TaniJur(.SUNPOU_1, .SUNPOU_2, 0, .SUNPOU_4,
@@ -245,7 +245,7 @@ Partial Public Class ProcessingInputForm
                 End If
 
                 ' Lot-managed items lose their lot when the dimensions change.
-                If _currentStockLine.Hin_LOT_FL = Definitions.genmLotFl.LOT Then
+                If _currentStockLine.Hin_LOT_FL = FKDef.genmLotFl.LOT Then
                     .LOT_NO = ""
                     .LOT_RENBAN = 0
 
@@ -280,7 +280,7 @@ Partial Public Class ProcessingInputForm
 
         Try
             With _currentStockLine
-                If .Kei_JUR_KEI_FL = Definitions.genmJurKeiFl.NotNeed Then
+                If .Kei_JUR_KEI_FL = FKDef.genmJurKeiFl.NotNeed Then
                     'AutoCalc_Jur(...)はしない仕様なので・・・
                 Else
                     AutoCalc_Jur(.Kei_JUR_KEI_FL, .TANI_JUR, .SUNPOU_4, .INSU, .Hin_JUR_HSU_FL, .JUR)
@@ -332,14 +332,14 @@ Partial Public Class ProcessingInputForm
                     ' any other result clears the line.
                     If intRtn = 0 Then
 
-                        intRtn = StaffData.FK02_Search_Hin(m_MeisaiInput_LotNo.HIN_CD, _
-                                                                  False, StaffData.StaffUsageFilter.SiyoAll, _
+                        intRtn = FK02.FK02_Search_Hin(m_MeisaiInput_LotNo.HIN_CD, _
+                                                                  False, FK02.FK02Siyokbn.SiyoAll, _
                                                                   "", "", "", 0, 0, 0, 0, 0, 0, 0)
                         ' Zai_Input_On_HinCd blanks LOT_NO, LOT_RENBAN, the warehouse and the
                         ' dimensions, so it must run before the lot values below are written. If
                         ' the item search does not return 0, the item fields are not reloaded but
                         ' the lot values are still applied.
-                        If intRtn = 0 Then Call Zai_Input_On_HinCd(PI_ZaiLstIndex, StaffData.gusrFK02_Hin)
+                        If intRtn = 0 Then Call Zai_Input_On_HinCd(PI_ZaiLstIndex, FK02.gusrFK02_Hin)
 
                         .LOT_RENBAN = m_MeisaiInput_LotNo.LOT_RENBAN
 
@@ -375,10 +375,10 @@ Partial Public Class ProcessingInputForm
                                               m_MeisaiInput_LotNo, "")
 
                         If intRtn = 0 Then
-                            intRtn = StaffData.FK02_Search_Hin(m_MeisaiInput_LotNo.HIN_CD, _
-                                                            False, StaffData.StaffUsageFilter.SiyoAll, _
+                            intRtn = FK02.FK02_Search_Hin(m_MeisaiInput_LotNo.HIN_CD, _
+                                                            False, FK02.FK02Siyokbn.SiyoAll, _
                                                             "", "", "", 0, 0, 0, 0, 0, 0, 0)
-                            If intRtn = 0 Then Call Zai_Input_On_HinCd(PI_ZaiLstIndex, StaffData.gusrFK02_Hin)
+                            If intRtn = 0 Then Call Zai_Input_On_HinCd(PI_ZaiLstIndex, FK02.gusrFK02_Hin)
 
                             .LOT_NO = m_MeisaiInput_LotNo.LOT_NO
                             .SUNPOU_1 = m_MeisaiInput_LotNo.SUNPOU_1
@@ -440,7 +440,7 @@ Partial Public Class ProcessingInputForm
 
         Try
             With _currentStockLine
-                If .Kei_JUR_KEI_FL = Definitions.genmJurKeiFl.NotNeed Then
+                If .Kei_JUR_KEI_FL = FKDef.genmJurKeiFl.NotNeed Then
                 Else
                     Call AutoCalc_Jur(.Kei_JUR_KEI_FL, .TANI_JUR, .SUNPOU_4, .INSU, .Hin_JUR_HSU_FL, .JUR)
                     Call Zai_Input_On_Jur(PI_ZaiLstIndex)
@@ -502,7 +502,7 @@ Partial Public Class ProcessingInputForm
 
                 If .LOT_RENBAN = 0 Then
                     Select Case .Hin_GENKA_HOU
-                        Case Definitions.genmGenkaHou.StandardCost
+                        Case FKDef.genmGenkaHou.StandardCost
                             If .G_TANKA_KBN = "P" Then
                                 .GENTANKA = .Hin_SUR_HGEN_TNK_NUKI
                             Else

@@ -4,7 +4,7 @@
 Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
 Partial Public Class ProcessingInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region " フォーム変数宣言 (共通)　加工入力　及び　加工変更"
     '--------------------------------------------------------------------
@@ -28,7 +28,7 @@ Partial Public Class ProcessingInputForm
         'グループ番号
         Dim GNO As Integer = 0
         '歩留端数
-        Dim BUN_HUR As CostDefinitions.genmKngHsuFl = CostDefinitions.genmKngHsuFl.Down
+        Dim BUN_HUR As FKDef.genmKngHsuFl = FKDef.genmKngHsuFl.Down
         Dim CalcBD As ScrapCalculator.gtypCalcScrap
         CalcBD = New ScrapCalculator.gtypCalcScrap
 
@@ -51,7 +51,7 @@ Partial Public Class ProcessingInputForm
 
             ' With the scrap feature off, this returns 0 without touching the grid, the totals or
             ' the scrap outputs.
-            If GlobalSettings.gunyUSE_SCRAP_JUR = 0 Then
+            If FK01.gunyUSE_SCRAP_JUR = 0 Then
                 rtn = 0
                 Exit Try
             End If
@@ -132,7 +132,7 @@ Partial Public Class ProcessingInputForm
                         ' A zero divisor skips the derivation, so that price is not set from this
                         ' material.
                         If ZaiInfo.INSU <> 0 Then
-                            CalcBD.ZAI_SUR_GENTANKA = CommonCalc.COM07_RoundDecimal(ZaiInfo.GENKA / ZaiInfo.INSU, GlobalSettings.gKetaTANKA_SYOSU_CALC, CommonCalc.Com07_RoundKbn.UpDown, True)
+                            CalcBD.ZAI_SUR_GENTANKA = Com07.COM07_RoundDecimal(ZaiInfo.GENKA / ZaiInfo.INSU, FK01.gKetaTANKA_SYOSU_CALC, Com07.Com07_RoundKbn.UpDown, True)
                         End If
 
                     Else
@@ -141,7 +141,7 @@ Partial Public Class ProcessingInputForm
 
                         If ZaiInfo.JUR <> 0 Then
 
-                            CalcBD.ZAI_JUR_GENTANKA = CommonCalc.COM07_RoundDecimal(ZaiInfo.GENKA / ZaiInfo.JUR, GlobalSettings.gKetaTANKA_SYOSU_CALC, CommonCalc.Com07_RoundKbn.UpDown, True)
+                            CalcBD.ZAI_JUR_GENTANKA = Com07.COM07_RoundDecimal(ZaiInfo.GENKA / ZaiInfo.JUR, FK01.gKetaTANKA_SYOSU_CALC, Com07.Com07_RoundKbn.UpDown, True)
 
                         End If
 
@@ -186,9 +186,9 @@ Partial Public Class ProcessingInputForm
 
                             '今回工程
                             If chkScrapJurGenkaPlus.Checked = True Then
-                                genmLotJur_Kon = CommonCalc.COM07_RoundDecimal(CalcBD.CALC_SRC_GENTNKA, GlobalSettings.gKetaTANKA_SYOSU_CALC, CommonCalc.Com07_RoundKbn.UpDown, True)
+                                genmLotJur_Kon = Com07.COM07_RoundDecimal(CalcBD.CALC_SRC_GENTNKA, FK01.gKetaTANKA_SYOSU_CALC, Com07.Com07_RoundKbn.UpDown, True)
                             Else
-                                genmLotJur_Kon = CommonCalc.COM07_RoundDecimal(CalcBD.ZAI_JUR_GENTANKA, GlobalSettings.gKetaTANKA_SYOSU_CALC, CommonCalc.Com07_RoundKbn.UpDown, True)
+                                genmLotJur_Kon = Com07.COM07_RoundDecimal(CalcBD.ZAI_JUR_GENTANKA, FK01.gKetaTANKA_SYOSU_CALC, Com07.Com07_RoundKbn.UpDown, True)
                             End If
 
                             ' For class "K" the chosen unit price is written as is. For any other
@@ -213,7 +213,7 @@ Partial Public Class ProcessingInputForm
                                     CalcTan = genmLotGentanka_Kon / sngINSU
                                     ' Rounded with the row's yield fraction mode. For example, an
                                     ' amount of 1000 with INSU 4 gives a unit price of 250.
-                                    CalcTan = CommonCalc.COM07_RoundDecimal(genmLotGentanka_Kon / sngINSU, GlobalSettings.gKetaTANKA_SYOSU_CALC, BUN_HUR, True)
+                                    CalcTan = Com07.COM07_RoundDecimal(genmLotGentanka_Kon / sngINSU, FK01.gKetaTANKA_SYOSU_CALC, BUN_HUR, True)
                                     SpdComm.SetCellValue_Decimal(spd1_Main, sprRow01 + m_SpdInfo.Fld(24).Dan, m_SpdInfo.Fld(24).Retu, CalcTan, True)
                                     '金額計算
                                     AutoCalc_Kin(tanka_kbn, sngINSU, sngJUR,
@@ -231,7 +231,7 @@ Partial Public Class ProcessingInputForm
             '合計表示設定
             RefreshTotal(-1) ' 全行合計計算する
 
-            SetNumericLabelText(lblTotal_ScrapJur, ScrapJur, GlobalSettings.gstrFmtJurSyosuDisp)
+            SetNumericLabelText(lblTotal_ScrapJur, ScrapJur, FK01.gstrFmtJurSyosuDisp)
             txtScrapGenka.Value = ScrapGenka
 
 
@@ -279,7 +279,7 @@ Partial Public Class ProcessingInputForm
         'グループ番号
         Dim GNO As Integer = 0
         '歩留端数
-        Dim BUN_HUR As CostDefinitions.genmKngHsuFl = CostDefinitions.genmKngHsuFl.Down
+        Dim BUN_HUR As FKDef.genmKngHsuFl = FKDef.genmKngHsuFl.Down
         '単価区分
         Dim strTANKA_KBN As String = ""
         '員数
@@ -352,13 +352,13 @@ Partial Public Class ProcessingInputForm
                                 If tanka_kbn = "P" Then
                                     ' With a zero divisor, genmLotTan is not reassigned here.
                                     If GTANKA_INS <> 0 Then
-                                        genmLotTan = CommonCalc.COM07_RoundDecimal(GENKA / GTANKA_INS, GlobalSettings.gKetaTANKA_SYOSU_CALC, CommonCalc.Com07_RoundKbn.UpDown, True)
+                                        genmLotTan = Com07.COM07_RoundDecimal(GENKA / GTANKA_INS, FK01.gKetaTANKA_SYOSU_CALC, Com07.Com07_RoundKbn.UpDown, True)
                                     End If
                                 Else
                                     '単価区分"K"の場合
                                     If tanka_kbn = "K" Then
                                         If Gtanka_Jur <> 0 Then
-                                            genmLotTan = CommonCalc.COM07_RoundDecimal(GENKA / Gtanka_Jur, GlobalSettings.gKetaTANKA_SYOSU_CALC, CommonCalc.Com07_RoundKbn.UpDown, True)
+                                            genmLotTan = Com07.COM07_RoundDecimal(GENKA / Gtanka_Jur, FK01.gKetaTANKA_SYOSU_CALC, Com07.Com07_RoundKbn.UpDown, True)
                                         End If
                                     End If
                                 End If
@@ -477,7 +477,7 @@ Partial Public Class ProcessingInputForm
                 f2 = Nothing
 
                 '次のコントロールにフォーカスセット
-                CommonFocus.SetFocusToNextControl(Me, btnSyosai, True, True, True)
+                Com09.SetFocusToNextControl(Me, btnSyosai, True, True, True)
             End If
 
             '詳細データ入力有無チェック
@@ -486,9 +486,9 @@ Partial Public Class ProcessingInputForm
             ' bInputData is read after GetLength, and the button colour shows whether any detail
             ' text is present.
             If MDL_Main.g_SyosaiKoumoku.bInputData = True Then
-                btnSyosai.BackColor = ControlDefaults.btnColorMemoOn
+                btnSyosai.BackColor = CtlDef.btnColorMemoOn
             Else
-                btnSyosai.BackColor = ControlDefaults.btnColorMemoOff
+                btnSyosai.BackColor = CtlDef.btnColorMemoOff
             End If
 
         Catch ex As Exception

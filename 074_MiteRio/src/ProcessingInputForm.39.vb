@@ -5,7 +5,7 @@ Imports FarPoint.Win.Spread
 
 
 Partial Public Class ProcessingInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region " クラス定数定義 "
 
@@ -228,7 +228,7 @@ Partial Public Class ProcessingInputForm
             Dlg = Nothing
 
             '次コントロールへ
-            CommonFocus.SetFocusToNextControl(Me, btnSyosai, True, True, True)
+            Com09.SetFocusToNextControl(Me, btnSyosai, True, True, True)
 
             Exit Sub
         Catch ex As Exception
@@ -364,7 +364,7 @@ Partial Public Class ProcessingInputForm
     Private Structure typTarget
         Dim DATA_NO As Integer
         Dim JDATA_NO As Integer
-        Dim KAKOU_FL As CostDefinitions.genmMacFl
+        Dim KAKOU_FL As FKDef.genmMacFl
 
         '<summary>Struct初期化処理</summary>
         Sub Initialize()
@@ -372,7 +372,7 @@ Partial Public Class ProcessingInputForm
             Me.JDATA_NO = 0
             ' Irai is set explicitly because a cleared target must not rely on the enum's zero
             ' value.
-            Me.KAKOU_FL = CostDefinitions.genmMacFl.Irai
+            Me.KAKOU_FL = FKDef.genmMacFl.Irai
         End Sub
     End Structure
 
@@ -627,7 +627,7 @@ Partial Public Class ProcessingInputForm
         ''' <summary>DATA_NO</summary>
         Dim DATA_NO As Integer
         ''' <summary>採番方式</summary>
-        Dim SAIBANHOU As CostDefinitions.genmSaibanHou
+        Dim SAIBANHOU As FKDef.genmSaibanHou
         ''' <summary>伝票No</summary>
         Dim DEN_NO As Integer
         ''' <summary>有効な伝票No下限</summary>

@@ -1,5 +1,5 @@
 Partial Class ProcessingInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '''<summary>
     '''Windows フォーム デザイナーのサポートに必要なメソッドです。

@@ -4,7 +4,7 @@ Imports FarPoint.Win.Spread
 
 Partial Public Class ProcessingInputForm
 
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
     '------------------------------------------------------------------------------------------
     'KeyDown共通処理
     '------------------------------------------------------------------------------------------
@@ -16,12 +16,12 @@ Partial Public Class ProcessingInputForm
     ''' <remarks></remarks>
     Private Sub NrmCtl_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles _
     txtDenYmd.KeyDown, _
-    txtNoukiYmd.KeyDown, _
+    DeliveryDateBox.KeyDown, _
     txtFinYmd.KeyDown, _
     radKakouFl_Jisseki.KeyDown, _
     radKakouFl_Irai.KeyDown, _
     radZaiSyuFl_Chin.KeyDown, _
-    radZaiSyuFl_Jisya.KeyDown, _
+    InventoryTypeOwnRadio.KeyDown, _
     txtZai_Gno_1.KeyDown, _
     txtZai_Gno_2.KeyDown, _
     txtZai_Gno_3.KeyDown, _
@@ -94,7 +94,7 @@ Partial Public Class ProcessingInputForm
     txtNounyuNm2.KeyDown
 
         'COMBOBOXがドロップされていない場合
-        If ControlDefaults.GetCustomControlIsDroppedDown(sender) = False Then
+        If CtlDef.GetCustomControlIsDroppedDown(sender) = False Then
             Dim targetControl As New Control
             targetControl = CType(sender, Control)
 
@@ -154,7 +154,7 @@ Partial Public Class ProcessingInputForm
                                                 e.Handled = True
                                                 ' Passing e.Shift as the direction makes plain Up
                                                 ' search backward.
-                                                CommonFocus.SetFocusToNextControl(Me, cTarget, e.Shift, cTarget.TabStop, True)
+                                                Com09.SetFocusToNextControl(Me, cTarget, e.Shift, cTarget.TabStop, True)
                                             End If
                                         Else
                                             ' Other fields start one before the field above and
@@ -163,7 +163,7 @@ Partial Public Class ProcessingInputForm
                                             ' on n - C_ZAIFIELD_COLS.
                                             If (sInitNum - C_ZAIFIELD_COLS - 1) = targetIdx Then
                                                 e.Handled = True
-                                                CommonFocus.SetFocusToNextControl(Me, cTarget, Not e.Shift, cTarget.TabStop, True)
+                                                Com09.SetFocusToNextControl(Me, cTarget, Not e.Shift, cTarget.TabStop, True)
                                             End If
                                         End If
                                     Next
@@ -198,19 +198,19 @@ Partial Public Class ProcessingInputForm
                                                 ' From a Gno field the jump happens whatever the
                                                 ' state of the starting control.
                                                 e.Handled = True
-                                                CommonFocus.SetFocusToNextControl(Me, cTarget, Not e.Shift, cTarget.TabStop, True)
+                                                Com09.SetFocusToNextControl(Me, cTarget, Not e.Shift, cTarget.TabStop, True)
                                             ElseIf cTarget.Name = "txtZai_HinCd_2" Or cTarget.Name = "txtZai_HinCd_3" Or _
                                             cTarget.Name = "txtZai_HinCd_4" Or cTarget.Name = "txtZai_HinCd_5" Then
                                                 If cTarget.Text <> "" Then
                                                     e.Handled = True
-                                                    CommonFocus.SetFocusToNextControl(Me, cTarget, Not e.Shift, cTarget.TabStop, True)
+                                                    Com09.SetFocusToNextControl(Me, cTarget, Not e.Shift, cTarget.TabStop, True)
                                                 End If
                                             Else
                                                 ' A disabled starting control also stops the jump
                                                 ' and leaves the key unhandled.
                                                 If cTarget.Enabled <> False Then
                                                     e.Handled = True
-                                                    CommonFocus.SetFocusToNextControl(Me, cTarget, Not e.Shift, cTarget.TabStop, True)
+                                                    Com09.SetFocusToNextControl(Me, cTarget, Not e.Shift, cTarget.TabStop, True)
                                                 End If
                                             End If
                                         End If
@@ -221,18 +221,18 @@ Partial Public Class ProcessingInputForm
                         ' moving the caret within the text.
                         Case Keys.Right
                             e.Handled = True
-                            CommonFocus.SetFocusToNextControl(Me, sender, Not e.Shift, DirectCast(sender, Control).TabStop, True)
+                            Com09.SetFocusToNextControl(Me, sender, Not e.Shift, DirectCast(sender, Control).TabStop, True)
 
                         Case Keys.Left
                             e.Handled = True
                             ' Left passes e.Shift as the direction, so plain Left moves backward
                             ' and Shift+Left moves forward.
-                            CommonFocus.SetFocusToNextControl(Me, sender, e.Shift, DirectCast(sender, Control).TabStop, True)
+                            Com09.SetFocusToNextControl(Me, sender, e.Shift, DirectCast(sender, Control).TabStop, True)
 
                         Case Keys.Return
                             e.Handled = True
                             ' Enter moves forward, and Shift+Enter moves backward.
-                            CommonFocus.SetFocusToNextControl(Me, sender, Not e.Shift, DirectCast(sender, Control).TabStop, True)
+                            Com09.SetFocusToNextControl(Me, sender, Not e.Shift, DirectCast(sender, Control).TabStop, True)
                     End Select
                 ' Outside the material rows, the arrow keys keep their default behaviour, such as
                 ' moving the caret or changing the radio selection. Only Enter is taken over.
@@ -240,7 +240,7 @@ Partial Public Class ProcessingInputForm
                     Select Case e.KeyCode
                         Case Keys.Return
                             e.Handled = True
-                            CommonFocus.SetFocusToNextControl(Me, sender, Not e.Shift, DirectCast(sender, Control).TabStop, True)
+                            Com09.SetFocusToNextControl(Me, sender, Not e.Shift, DirectCast(sender, Control).TabStop, True)
                     End Select
             End Select
 

@@ -1,7 +1,7 @@
 Imports GrapeCity.Win.Editors
 
 Partial Public Class ProcessingInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     'スキップ項目
 
@@ -46,10 +46,10 @@ Partial Public Class ProcessingInputForm
                 txtNounyuNm1.Validating, txtNounyuNm2.Validating,
                 txtGotantou.Validating,
                 txtZai_HinNm_1.Validating, txtZai_Kikaku_1.Validating, txtZai_GtankaKbn_1.Validating, txtZai_Bikou_1.Validating,
-                txtZai_HinNm_2.Validating, txtZai_Kikaku_2.Validating, txtZai_GtankaKbn_2.Validating, txtZai_Bikou_2.Validating,
-                txtZai_HinNm_3.Validating, txtZai_Kikaku_3.Validating, txtZai_GtankaKbn_3.Validating, txtZai_Bikou_3.Validating,
+                txtZai_HinNm_2.Validating, SpecificationSecond.Validating, txtZai_GtankaKbn_2.Validating, txtZai_Bikou_2.Validating,
+                txtZai_HinNm_3.Validating, SpecificationThird.Validating, txtZai_GtankaKbn_3.Validating, txtZai_Bikou_3.Validating,
                 txtZai_HinNm_4.Validating, txtZai_Kikaku_4.Validating, txtZai_GtankaKbn_4.Validating, txtZai_Bikou_4.Validating,
-                txtZai_HinNm_5.Validating, txtZai_Kikaku_5.Validating, txtZai_GtankaKbn_5.Validating, txtZai_Bikou_5.Validating
+                txtZai_HinNm_5.Validating, SpecificationBox.Validating, txtZai_GtankaKbn_5.Validating, txtZai_Bikou_5.Validating
 
         With CType(sender, GcTextBox)
             ' Trimming here means a value made only of spaces leaves the field as an empty string.
@@ -66,7 +66,7 @@ Partial Public Class ProcessingInputForm
                                                 Handles cboEditor_Hinsyu.KeyDown
         ' Acts only while the list is closed. With the list open, Delete and Back keep their
         ' normal behaviour.
-        If Not ControlDefaults.GetCustomControlIsDroppedDown(sender) Then
+        If Not CtlDef.GetCustomControlIsDroppedDown(sender) Then
 
             Select Case e.KeyCode
                 Case Keys.Delete, Keys.Back
@@ -113,7 +113,7 @@ Partial Public Class ProcessingInputForm
         '伝票参照
         Dim nRtn As Integer = FK03Mac.ShowSansyo(Me, typSansyouFK03Lst, FK03Mac.genmFK03InitialCond_KakouFl.Any,
                                                  False, False, FK03Mac.genmFK03MacInitialCond_LogData.OutOfUse)
-        Call GlobalSettings.FK01_FncToTopGamen(Me.Handle, "")
+        Call FK01.FK01_FncToTopGamen(Me.Handle, "")
 
         If nRtn = 0 Then
             txtDenNo.Text = typSansyouFK03Lst.Item(0).DEN_NO
@@ -122,7 +122,7 @@ Partial Public Class ProcessingInputForm
             ' other modes only the slip number is set.
             If m_Mode = MyMode.Edit_1 OrElse m_Mode = MyMode.Delete_1 Then
                 With typSansyouFK03Lst.Item(0)
-                    If GlobalSettings.gkinoSIR_USE_JYUNO = True Then
+                    If FK01.gkinoSIR_USE_JYUNO = True Then
                         '受入番号
                         OrderNoTextBox.Text = .JYU_NO           '受入番号
                         OrderNoTextBox.Modified = False
@@ -165,7 +165,7 @@ ENTER_PROCESS:
                     '伝票参照
                     Dim nRtnEnter As Integer = FK03Mac.ShowSansyo(Me, typSansyouFK03Lst, FK03Mac.genmFK03InitialCond_KakouFl.Any,
                                                                   False, False, FK03Mac.genmFK03MacInitialCond_LogData.OutOfUse)
-                    Call GlobalSettings.FK01_FncToTopGamen(Me.Handle, "")
+                    Call FK01.FK01_FncToTopGamen(Me.Handle, "")
 
                     If nRtnEnter = 0 Then
 
@@ -173,7 +173,7 @@ ENTER_PROCESS:
 
                             txtDenNo.Text = .DEN_NO
                             txtDenNo.Modified = False
-                            If GlobalSettings.gkinoSIR_USE_JYUNO Then
+                            If FK01.gkinoSIR_USE_JYUNO Then
                                 '受入番号
                                 OrderNoTextBox.Text = .JYU_NO
                                 OrderNoTextBox.Modified = False
@@ -204,7 +204,7 @@ ENTER_PROCESS:
             ' In other modes Enter only moves focus, backwards when Shift is held.
             Case Else
                 e.Handled = True
-                Call CommonFocus.SetFocusToNextControl(Me, DirectCast(sender, Control), Not e.Shift, DirectCast(sender, Control).TabStop, True)
+                Call Com09.SetFocusToNextControl(Me, DirectCast(sender, Control), Not e.Shift, DirectCast(sender, Control).TabStop, True)
         End Select
 
     End Sub
@@ -292,7 +292,7 @@ ENTER_PROCESS:
     End Sub
 
     Private Sub txtJyuNo_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles OrderNoTextBox.KeyDown
-        Dim list As New List(Of FK03Jyu.gtypFK03Jyu)
+        Dim list As New List(Of OrderLookup.OrderRecord)
 
         Select Case e.KeyCode
             Case Keys.Enter
@@ -308,10 +308,10 @@ ENTER_PROCESS:
 
         e.Handled = True
         '受入残伝票参照
-        Dim nRtn As Integer = FK03Jyu.ShowSansyo(Me, list, FK03Jyu.genmFK03InitialCond_SyukkaFl.Any,
-                      False, GlobalSettings.FK01_Kengen_CanUse(m_nKyokaKbn_JyuDsp) And GlobalSettings.FK01_Kengen_CanSyokai(m_nKyokaKbn_JyuDsp),
-                      FK03Jyu.genmFK03JyuInitialCond_LogData.OutOfUse, False)
-        Call GlobalSettings.FK01_FncToTopGamen(Me.Handle, "")
+        Dim nRtn As Integer = OrderLookup.ShowSansyo(Me, list, OrderLookup.genmFK03InitialCond_SyukkaFl.Any,
+                      False, FK01.FK01_Kengen_CanUse(m_nKyokaKbn_JyuDsp) And FK01.FK01_Kengen_CanSyokai(m_nKyokaKbn_JyuDsp),
+                      OrderLookup.genmFK03JyuInitialCond_LogData.OutOfUse, False)
+        Call FK01.FK01_FncToTopGamen(Me.Handle, "")
         ' A non-zero return means nothing was chosen, and all fields stay as they were.
         If nRtn <> 0 Then
             Exit Sub
@@ -322,7 +322,7 @@ ENTER_PROCESS:
             OrderNoTextBox.Text = .JYU_NO
             OrderNoTextBox.Modified = False
 
-            DeliveryDateLabel.Text = DateFormatter.Com06_DayFmt(.NOUKI_YMD)
+            DeliveryDateLabel.Text = Com06.Com06_DayFmt(.NOUKI_YMD)
             ' The two name parts are joined with no separator. For example, "AB" and "Co" give
             ' "ABCo".
             CustomerNameLabel.Text = .TOKSK_NM1 & .TOKSK_NM2
@@ -336,7 +336,7 @@ ENTER_PROCESS:
 
 ENTER_PROCESS:
         e.Handled = True
-        Call CommonFocus.SetFocusToNextControl(Me, DirectCast(sender, Control), Not e.Shift, DirectCast(sender, Control).TabStop, True)
+        Call Com09.SetFocusToNextControl(Me, DirectCast(sender, Control), Not e.Shift, DirectCast(sender, Control).TabStop, True)
 
     End Sub
 
@@ -353,7 +353,7 @@ ENTER_PROCESS:
         Dim errMsg As String = ""
         Dim nRtn As Integer
         '--------------------------------------------
-        Dim wList As New List(Of OrderData.OrderHeader)
+        Dim wList As New List(Of CLS_D06_Jyu.gtypJyuHd)
 
         If OrderNoTextBox.Modified Then
             ' Only Add_1 looks the number up. Other modes just clear Modified and leave the text
@@ -378,7 +378,7 @@ ENTER_PROCESS:
                             End If
                             With wList.Item(index)
                                 OrderNoTextBox.Text = .JYU_NO
-                                DeliveryDateLabel.Text = DateFormatter.Com06_DayFmt(.NOUKI_YMD)
+                                DeliveryDateLabel.Text = Com06.Com06_DayFmt(.NOUKI_YMD)
                                 CustomerNameLabel.Text = .TOKSK_NM1 & .TOKSK_NM2
                             End With
                             m_Target.JDATA_NO = wList.Item(index).JDATA_NO
@@ -428,15 +428,15 @@ ENTER_PROCESS:
         e.Handled = True
         ' The text from before the key press must be stored in this shared field before each
         ' FK02_Search_Sirsk call.
-        StaffData.gusrFK02_SirskCdTop = swkCdTop
+        FK02.gusrFK02_SirskCdTop = swkCdTop
         ' A non-zero return leaves code and names unchanged.
-        If StaffData.FK02_Search_Sirsk(txtSirskCd.Text, True, StaffData.StaffUsageFilter.SiyoOn, m_sKnskInitJigyouCd) <> 0 Then
+        If FK02.FK02_Search_Sirsk(txtSirskCd.Text, True, FK02.FK02Siyokbn.SiyoOn, m_sKnskInitJigyouCd) <> 0 Then
 
             Exit Sub
         End If
         ' The chosen code is read again into m_Sirsk, restricted to SiyoOn. m_Sirsk is only read
         ' after this returns 0.
-        If GetSirskStruct(StaffData.gusrFK02_Sirsk.SIRSK_CD, MasterDefinitions.defFindSiyoKbn.SiyoOn) <> 0 Then
+        If GetSirskStruct(FK02.gusrFK02_Sirsk.SIRSK_CD, MstDef.defFindSiyoKbn.SiyoOn) <> 0 Then
             Exit Sub
         End If
 
@@ -464,10 +464,10 @@ ENTER_PROCESS:
                 e.Handled = True
                 txtSirskCd_Validating(sender, Nothing)
                 If Trim(txtSirskCd.Text) = "" Then
-                    StaffData.gusrFK02_SirskCdTop = swkCdTop
-                    If StaffData.FK02_Search_Sirsk(txtSirskCd.Text, True, StaffData.StaffUsageFilter.SiyoOn, m_sKnskInitJigyouCd) = 0 Then
+                    FK02.gusrFK02_SirskCdTop = swkCdTop
+                    If FK02.FK02_Search_Sirsk(txtSirskCd.Text, True, FK02.FK02Siyokbn.SiyoOn, m_sKnskInitJigyouCd) = 0 Then
 
-                        If GetSirskStruct(StaffData.gusrFK02_Sirsk.SIRSK_CD, MasterDefinitions.defFindSiyoKbn.SiyoOn) =
+                        If GetSirskStruct(FK02.gusrFK02_Sirsk.SIRSK_CD, MstDef.defFindSiyoKbn.SiyoOn) =
                                 0 Then
                             With m_Sirsk
                                 txtSirskCd.Text = .CD
@@ -488,7 +488,7 @@ ENTER_PROCESS:
         ' In modes other than Add_1 and Edit2, Enter is left unhandled.
         If m_Mode = MyMode.Edit2 Then
             e.Handled = True
-            Call CommonFocus.SetFocusToNextControl(Me, DirectCast(sender, Control), Not e.Shift, DirectCast(sender, Control).TabStop, True)
+            Call Com09.SetFocusToNextControl(Me, DirectCast(sender, Control), Not e.Shift, DirectCast(sender, Control).TabStop, True)
         End If
 
     End Sub
@@ -498,7 +498,7 @@ ENTER_PROCESS:
             If txtSirskCd.Text <> "" Then
                 ' A code that is not found, or not SiyoOn, clears code and names without a
                 ' message.
-                If GetSirskStruct(txtSirskCd.Text, MasterDefinitions.defFindSiyoKbn.SiyoOn) = 0 Then
+                If GetSirskStruct(txtSirskCd.Text, MstDef.defFindSiyoKbn.SiyoOn) = 0 Then
                     With m_Sirsk
 
                         txtSirskCd.Text = .CD
@@ -524,7 +524,7 @@ ENTER_PROCESS:
 
     Private Sub radKakouFl_Click(sender As Object, e As System.EventArgs) Handles radKakouFl_Jisseki.Click, radKakouFl_Irai.Click
         Dim errMsg As String = ""
-        Dim nKakouFl As CostDefinitions.genmMacFl
+        Dim nKakouFl As FKDef.genmMacFl
         Dim br As Boolean = False
         Dim nCntReDraw As Integer = 0
 
@@ -532,9 +532,9 @@ ENTER_PROCESS:
         Try
             '加工区分
             If CType(sender, Control).Name = radKakouFl_Jisseki.Name Then
-                nKakouFl = CostDefinitions.genmMacFl.Jisseki
+                nKakouFl = FKDef.genmMacFl.Jisseki
             Else
-                nKakouFl = CostDefinitions.genmMacFl.Irai
+                nKakouFl = FKDef.genmMacFl.Irai
             End If
 
             ' Clicking the flag that is already set returns with br True, so no redraw and no
@@ -604,16 +604,16 @@ ENTER_PROCESS:
     Private Sub radZaiSyuFl_Click(sender As Object, e As System.EventArgs) Handles InventoryTypeOwnRadio.Click, radZaiSyuFl_Chin.Click
 
         Dim errMsg As String = ""
-        Dim nZaiSyuFl As CostDefinitions.genmZaiSyuFl
+        Dim nZaiSyuFl As FKDef.genmZaiSyuFl
         Dim br As Boolean = False
 
 
         Try
             '材料処理
             If CType(sender, Control).Name = InventoryTypeOwnRadio.Name Then
-                nZaiSyuFl = CostDefinitions.genmZaiSyuFl.Jisya
+                nZaiSyuFl = FKDef.genmZaiSyuFl.Jisya
             Else
-                nZaiSyuFl = CostDefinitions.genmZaiSyuFl.Chin
+                nZaiSyuFl = FKDef.genmZaiSyuFl.Chin
             End If
 
 
@@ -678,7 +678,7 @@ ENTER_PROCESS:
         If chkScrapKinGenkaMinus.Checked Then
             ' Checking loads the default scrap unit price from the global setting. Unchecking
             ' resets the price to 0 and locks the field.
-            txtScrapGentanka.Value = GlobalSettings.gunySCRAP_JUR_GENTANKA
+            txtScrapGentanka.Value = FK01.gunySCRAP_JUR_GENTANKA
             txtScrapGentanka.Enabled = True
         Else
             txtScrapGentanka.Value = 0
@@ -707,7 +707,7 @@ ENTER_PROCESS:
             If .Enabled Then
                 .BackColor = System.Drawing.Color.Transparent
             Else
-                .BackColor = ControlDefaults.lockedBackColor
+                .BackColor = CtlDef.lockedBackColor
             End If
         End With
     End Sub
@@ -717,7 +717,7 @@ ENTER_PROCESS:
             If .Enabled Then
                 .BackColor = System.Drawing.Color.Transparent
             Else
-                .BackColor = ControlDefaults.lockedBackColor
+                .BackColor = CtlDef.lockedBackColor
             End If
         End With
     End Sub
@@ -762,18 +762,18 @@ ENTER_PROCESS:
 
         e.Handled = True
 
-        If StaffData.FK02_Search_KakouSyu(txtKakouSyuCd.Text, True) <> 0 Then
+        If FK02.FK02_Search_KakouSyu(txtKakouSyuCd.Text, True) <> 0 Then
             Exit Sub
         End If
 
         ' Compared before the text is overwritten below, so the update button changes only when a
         ' different processing type was chosen.
-        If txtKakouSyuCd.Text <> StaffData.gusrFK02_KakouSyu.BNR_CD Then
+        If txtKakouSyuCd.Text <> FK02.gusrFK02_KakouSyu.BNR_CD Then
             '実績更新ボタン状態遷移
             ChangeKosinBtnStateToCanUse()
         End If
 
-        With StaffData.gusrFK02_KakouSyu
+        With FK02.gusrFK02_KakouSyu
             txtKakouSyuCd.Text = .BNR_CD
             ' Modified is cleared here, so the Validating call below returns without a second
             ' lookup.
@@ -784,7 +784,7 @@ ENTER_PROCESS:
         Exit Sub
 ENTER_PROCESS:
         e.Handled = True
-        Call CommonFocus.SetFocusToNextControl(Me, DirectCast(sender, Control), Not e.Shift, DirectCast(sender, Control).TabStop, True)
+        Call Com09.SetFocusToNextControl(Me, DirectCast(sender, Control), Not e.Shift, DirectCast(sender, Control).TabStop, True)
 
     End Sub
 
@@ -793,8 +793,8 @@ ENTER_PROCESS:
             If txtKakouSyuCd.Text <> "" Then
                 ' Validating passes False where the key handler passes True. An unknown code
                 ' clears both code and name with no message.
-                If StaffData.FK02_Search_KakouSyu(txtKakouSyuCd.Text, False) = 0 Then
-                    With StaffData.gusrFK02_KakouSyu
+                If FK02.FK02_Search_KakouSyu(txtKakouSyuCd.Text, False) = 0 Then
+                    With FK02.gusrFK02_KakouSyu
                         txtKakouSyuCd.Text = .BNR_CD
                         ProcessTypeNameLabel.Text = .BNR_NM
                     End With

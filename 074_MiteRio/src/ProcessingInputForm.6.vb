@@ -6,7 +6,7 @@ Imports FarPoint.Win.Spread.Model
 Imports System.ComponentModel
 
 Partial Public Class ProcessingInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "定数宣言"
     '*************************************************************************************
@@ -47,7 +47,7 @@ Partial Public Class ProcessingInputForm
 
                 '担当者検索画面表示
                 If FK02_Search_Tanto(txtTanCd.Text, _
-                                True, StaffUsageFilter.SiyoOn, "", m_sKnskInitJigyouCd) = Com01Def.C_OK Then
+                                True, FK02.FK02Siyokbn.SiyoOn, "", m_sKnskInitJigyouCd) = Com01Def.C_OK Then
 
                     '固有処理（選択した検索値を項目に反映する）
                     '担当者に変更があれば、再検索モードチェンジ可能
@@ -91,7 +91,7 @@ Partial Public Class ProcessingInputForm
         If Me.txtTanCd.Modified = True Then       ' 訂正されているか？
             If Me.txtTanCd.Text <> "" Then
                 If FK02_Search_Tanto(Me.txtTanCd.Text, _
-                                    False, StaffUsageFilter.SiyoOn, "", "") = Com01Def.C_OK Then
+                                    False, FK02.FK02Siyokbn.SiyoOn, "", "") = Com01Def.C_OK Then
 
                     Me.m_Tanto = gusrFK02_Tanto
 
@@ -144,7 +144,7 @@ Partial Public Class ProcessingInputForm
 
                 '納入店検索画面表示
 
-                If gunyKNSK_INIT_URI_NOUNYU = CostDefinitions.genmKnskInitUriNounyu.TanJigyou Then
+                If gunyKNSK_INIT_URI_NOUNYU = FKDef.genmKnskInitUriNounyu.TanJigyou Then
                     ' In TanJigyou mode the search is limited to the staff member's JIGYOU_CD. If
                     ' no staff member is set, that code is empty.
                     sJigyouCd = m_Tanto.JIGYOU_CD
@@ -155,7 +155,7 @@ Partial Public Class ProcessingInputForm
                 End If
 
                 If FK02_Search_Nounyusaki("", txtNounyuCd.Text, _
-                                            True, StaffUsageFilter.SiyoOn, sJigyouCd) = Com01Def.C_OK Then
+                                            True, FK02.FK02Siyokbn.SiyoOn, sJigyouCd) = Com01Def.C_OK Then
 
                     '固有処理（選択した検索値を項目に反映する）
                     '納入先に変更があれば、再検索モードチェンジ可能
@@ -196,7 +196,7 @@ Partial Public Class ProcessingInputForm
             If Me.txtNounyuCd.Text <> "" Then
                 ' A typed code is looked up without the JIGYOU_CD that the F4 search may pass.
                 If FK02_Search_Nounyusaki("", Me.txtNounyuCd.Text, _
-                                            False, StaffUsageFilter.SiyoOn, "") = Com01Def.C_OK Then
+                                            False, FK02.FK02Siyokbn.SiyoOn, "") = Com01Def.C_OK Then
                     With gusrFK02_Nounyu
                         Me.txtNounyuCd.Text = .NOUNYU_CD
                         Me.txtNounyuNm1.Text = .NOUNYU_NM1
@@ -297,7 +297,7 @@ Partial Public Class ProcessingInputForm
         '　　　：(I)キー押下イベントパラメータ
         '****************************************************
         '検索ボタンによる品名検索がキャンセルされた場合の処理
-        If ControlDefaults.GetCustomControlIsDroppedDown(sender) = True Then
+        If CtlDef.GetCustomControlIsDroppedDown(sender) = True Then
             ' While a dropdown is open, keys belong to it and are not forwarded to the grid.
             Exit Sub
         End If
@@ -397,9 +397,9 @@ Partial Public Class ProcessingInputForm
                             ' The initial product search condition depends on the global mode: the
                             ' staff JIGYOU_CD or the supplier box text. In any other mode both
                             ' stay as Initialize left them.
-                            If gunyKNSK_INIT_SIR_HIN = CostDefinitions.genmKnskInitSirHin.TanJigyou Then
+                            If gunyKNSK_INIT_SIR_HIN = FKDef.genmKnskInitSirHin.TanJigyou Then
                                 initJoken.JigyouCd = m_Tanto.JIGYOU_CD
-                            ElseIf gunyKNSK_INIT_SIR_HIN = CostDefinitions.genmKnskInitSirHin.Sirsk Then
+                            ElseIf gunyKNSK_INIT_SIR_HIN = FKDef.genmKnskInitSirHin.Sirsk Then
                                 initJoken.SirskCd = txtSirskCd.Text
                             End If
 
@@ -407,9 +407,9 @@ Partial Public Class ProcessingInputForm
                             'グローバル変数に品の検索値を入れる
                             '*************************************
                             gusrFK02_HinCdTop = sEditText
-                            lRet = StaffData.FK02_Search_Hin(txtEditorStr_Cd.Text, _
+                            lRet = FK02.FK02_Search_Hin(txtEditorStr_Cd.Text, _
                                             True, _
-                                            StaffData.StaffUsageFilter.SiyoOn, _
+                                            FK02.FK02Siyokbn.SiyoOn, _
                                             "", _
                                             initJoken.SirskCd, _
                                             initJoken.JigyouCd, _
@@ -445,7 +445,7 @@ Partial Public Class ProcessingInputForm
 
                         'ロットの場合
                         Case 2
-                            Dim ZaikoLot As New LotInputs.gtypFK13SelLot
+                            Dim ZaikoLot As New FK13Lot.gtypFK13SelLot
 
                             e.Handled = True
 
@@ -483,11 +483,11 @@ Partial Public Class ProcessingInputForm
                                                         Or FK03JyuMei.genmFK03JyuMei_JyuStateBit.Syukko_Cyu, _
                                                         FK03JyuMei.genmFK03JyuMei_SyukkaFlBit.Any, _
                                                         pJyutyuIn, _
-                                                        GlobalSettings.FK01_Kengen_CanUse(Me.m_nKyokaKbn_JyuDsp) And FK01_Kengen_CanSyokai(Me.m_nKyokaKbn_JyuDsp), _
+                                                        FK01.FK01_Kengen_CanUse(Me.m_nKyokaKbn_JyuDsp) And FK01_Kengen_CanSyokai(Me.m_nKyokaKbn_JyuDsp), _
                                                         sEditText, 0, "", False)
 
                             ' This runs whether or not an order line was chosen.
-                            GlobalSettings.FK01_FncToTopGamen(Me.Handle, "")
+                            FK01.FK01_FncToTopGamen(Me.Handle, "")
 
 
                             If lRet = Com01Def.C_OK Then
@@ -545,9 +545,9 @@ Partial Public Class ProcessingInputForm
                         '品コード
                         Case 4
                             If Me.txtEditorStr_Cd.Modified = True AndAlso Me.txtEditorStr_Cd.Text <> "" Then      ' 訂正されているか？
-                                lRet = StaffData.FK02_Search_Hin(Me.txtEditorStr_Cd.Text, _
+                                lRet = FK02.FK02_Search_Hin(Me.txtEditorStr_Cd.Text, _
                                             False, _
-                                            StaffData.StaffUsageFilter.SiyoOn, _
+                                            FK02.FK02Siyokbn.SiyoOn, _
                                             "", _
                                             "", _
                                             "", _
@@ -594,9 +594,9 @@ Partial Public Class ProcessingInputForm
                                 e.Handled = True
                                 '20251105 取り込む 加工検品実績入力.xlsmの如く、仕入先＝自社に設定
                                 initJoken.Initialize()
-                                If gunyKNSK_INIT_SIR_HIN = CostDefinitions.genmKnskInitSirHin.TanJigyou Then
+                                If gunyKNSK_INIT_SIR_HIN = FKDef.genmKnskInitSirHin.TanJigyou Then
                                     initJoken.JigyouCd = m_Tanto.JIGYOU_CD
-                                ElseIf gunyKNSK_INIT_SIR_HIN = CostDefinitions.genmKnskInitSirHin.Sirsk Then
+                                ElseIf gunyKNSK_INIT_SIR_HIN = FKDef.genmKnskInitSirHin.Sirsk Then
                                     initJoken.SirskCd = txtSirskCd.Text
                                 End If
 
@@ -604,9 +604,9 @@ Partial Public Class ProcessingInputForm
                                 'グローバル変数に品の検索値を入れる
                                 '*************************************
                                 gusrFK02_HinCdTop = sEditText
-                                lRet = StaffData.FK02_Search_Hin(txtEditorStr_Cd.Text, _
+                                lRet = FK02.FK02_Search_Hin(txtEditorStr_Cd.Text, _
                                                 True, _
-                                                StaffData.StaffUsageFilter.SiyoOn, _
+                                                FK02.FK02Siyokbn.SiyoOn, _
                                                 "", _
                                                 initJoken.SirskCd, _
                                                 initJoken.JigyouCd, _
@@ -732,7 +732,7 @@ Partial Public Class ProcessingInputForm
                         Case 18
                             e.Handled = True
                             '20251105  加工検品の如く参照を呼ぶ（Coming Home　21 20140408）
-                            If FK02_Search_Souko(txtEditorStr_Nm.Text, True, StaffUsageFilter.SiyoOn, m_Tanto.JIGYOU_CD) = Com01Def.C_OK Then
+                            If FK02_Search_Souko(txtEditorStr_Nm.Text, True, FK02.FK02Siyokbn.SiyoOn, m_Tanto.JIGYOU_CD) = Com01Def.C_OK Then
                                 With m_MeisaiInput_Souko
                                     .Initialize()
                                     ' The stored record keeps trimmed values, while the editor
@@ -755,7 +755,7 @@ Partial Public Class ProcessingInputForm
                         '倉庫CD
                         Case 18
                             e.Handled = True
-                            If FK02_Search_Souko(txtEditorStr_Nm.Text, True, StaffUsageFilter.SiyoOn, m_Tanto.JIGYOU_CD) = Com01Def.C_OK Then
+                            If FK02_Search_Souko(txtEditorStr_Nm.Text, True, FK02.FK02Siyokbn.SiyoOn, m_Tanto.JIGYOU_CD) = Com01Def.C_OK Then
                                 With m_MeisaiInput_Souko
                                     .Initialize()
                                     .Soukoinfo.SOUKO_CD = gusrFK02_Souko.SOUKO_CD.Trim

@@ -1,5 +1,5 @@
 Partial Class ProcessingInputForm
-    Inherits MiteRio.CommonFormBase
+    Inherits FRM_COM01_001
 
     'メモ: 以下のプロシージャは Windows Form デザイナーで必要です。
     'Windows Form デザイナーを使用して変更できます。  

@@ -4,7 +4,7 @@ Option Explicit On
 Imports GrapeCity.Win.Editors
 
 Partial Public Class ProcessingInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
     ''' <summary>
     ''' Runs on every edit. e.Result is the text as it would be after the change, and setting
     ''' e.Cancel keeps the previous text. Other Tag values get no filtering.

@@ -4,7 +4,7 @@ Imports FarPoint.Win.Spread.CellType
 Imports GrapeCity.Win.Editors
 
 Partial Public Class ProcessingInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '操作モード
 
@@ -84,7 +84,7 @@ Partial Public Class ProcessingInputForm
                             With m_SpdInfo
                                 '・電極入力
                                 strBuff1 = SpdComm.GetCellValue_String(spd1_Main, intDan + .Fld(e_SpdFldNo.Denku).Dan, .Fld(e_SpdFldNo.Denku).Retu)
-                                Call RateMasterLookup.FK07_GetDenkuIdx(m_DenkuMac, strBuff1)
+                                Call FK07.FK07_GetDenkuIdx(m_DenkuMac, strBuff1)
                                 '・成形
                                 strBuff1 = SpdComm.GetCellValue_String(spd1_Main, intDan + .Fld(e_SpdFldNo.SeikeiHoho).Dan, .Fld(e_SpdFldNo.SeikeiHoho).Retu)
                                 '・加工先
@@ -214,7 +214,7 @@ Partial Public Class ProcessingInputForm
         End If
     End Sub
 
-    Private Sub pnlBd_Spd_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles pnlBd_Spd.Leave
+    Private Sub pnlBd_Spd_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles BundleSpeedPanel.Leave
         ' Leaving the grid panel writes the active editor's content back into its cell, so typed
         ' input is not lost.
         Call CellUpdateFromEditor(Me.ActiveControl)

@@ -10,7 +10,7 @@ Imports MiteRio.SpdComm2
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class ProcessingInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     'Windows フォーム デザイナーで必要です。
     Private components As System.ComponentModel.IContainer
@@ -40,7 +40,6 @@ Partial Public Class ProcessingInputForm
     Private Const C_ZAIFIELD_COLS As Integer = 17
 
     Private Const C_MAC_SIJISYO_PGID As String = "DL65"            'マクロ指示書印刷のPGID
-    Private Const C_MAC_SIJISYO_EXENAME As String = "SeldaFen_DL65.exe" '実行形式名
 
     Private Const C_JYUDSP_PGID As String = "D06S"
 
@@ -86,7 +85,7 @@ Partial Public Class ProcessingInputForm
     Private m_nKyokaKbn_JyuDsp As Integer
 
     Private m_clsMac As CLS_D65_Mac
-    Private m_clsJyu As OrderData
+    Private m_clsJyu As CLS_D06_Jyu
 
     Private m_clsSirsk As CLS_M42_Sirsk
 
@@ -97,25 +96,25 @@ Partial Public Class ProcessingInputForm
 
     Private m_Saiban As typSaiban
 
-    Private m_Tanto As StaffData.gtypTanto_Rec
+    Private m_Tanto As FK02.gtypTanto_Rec
     ''' <summary>
     ''' Array fields are Nothing until they are assigned, and the same holds for m_Tani and
     ''' _taxRates. Check them before indexing or taking Length.
     ''' </summary>
-    Private m_DenkuMac As RateMasterLookup.gtypFK07Denku()
+    Private m_DenkuMac As FK07.gtypFK07Denku()
     ''' <summary>
     ''' An Integer field starts at 0, which is also the index of the first entry in m_DenkuMac. An
     ''' index that was never set and one that points at the first entry look the same.
     ''' </summary>
     Private m_nInitDenkuIdx As Integer
-    Private m_Tani As RateMasterLookup.gtypFK07Tani()
-    Private _taxRates As RateMasterLookup.gtypFK07Kazei()
+    Private m_Tani As FK07.gtypFK07Tani()
+    Private _taxRates As FK07.gtypFK07Kazei()
 
     '加工入力
     '選択時のマスタ情報を格納する
-    Private m_MeisaiInput_Hin As StaffData.gtypHin_Rec
+    Private m_MeisaiInput_Hin As FK02.gtypHin_Rec
     Private m_MeisaiInput_Souko As FK13_ZAIKO.typZaikoCalcInfo
-    Private m_MeisaiInput_LotNo As LotInputs.gtypFK13SelLot
+    Private m_MeisaiInput_LotNo As FK13Lot.gtypFK13SelLot
     Private m_MeisaiInput_JLineNo As FK03JyuMei.gtypFK03JyuMei
 
     '変更前情報記憶

@@ -8,6 +8,7 @@ Public Class ProgramStartTests
 
     <Theory>
     <InlineData("M66")>
+    <InlineData("D41")>
     <InlineData("F01")>
     <InlineData("M21")>
     <InlineData("F03")>
