@@ -399,19 +399,19 @@ Partial Public Class FRM_C22_001
                 ' the last slip-type radio clicked.
                 Select Case m_DeleteFl
                     Case enmDeleteFl.Mit
-                        ' Any lookup form left in FK03Jyu.m_SansyoForm is disposed and cleared
+                        ' Any lookup form left in OrderLookup.m_SansyoForm is disposed and cleared
                         ' before ShowSansyo is called again. Only this branch and the Jyu branch
                         ' do this.
-                        If FK03Jyu.m_SansyoForm IsNot Nothing Then
-                            FK03Jyu.m_SansyoForm.Dispose()
-                            FK03Jyu.m_SansyoForm = Nothing
+                        If OrderLookup.m_SansyoForm IsNot Nothing Then
+                            OrderLookup.m_SansyoForm.Dispose()
+                            OrderLookup.m_SansyoForm = Nothing
                         End If
-                        Dim pObjFK03Est As New List(Of FK03Jyu.gtypFK03Jyu)
+                        Dim pObjFK03Est As New List(Of OrderLookup.OrderRecord)
 
                         ' Any nonzero result leaves txtDenNo untouched. FK01_FncToTopGamen is
                         ' called with this form's handle on both the early-exit path and the
                         ' success path.
-                        If (FK03Jyu.ShowSansyo(Me, pObjFK03Est, FK03Jyu.genmFK03InitialCond_SyukkaFl.Any, False, False, FK03Jyu.genmFK03JyuInitialCond_LogData.OutOfUse, False) <> 0) Then
+                        If (OrderLookup.ShowSansyo(Me, pObjFK03Est, OrderLookup.genmFK03InitialCond_SyukkaFl.Any, False, False, OrderLookup.genmFK03JyuInitialCond_LogData.OutOfUse, False) <> 0) Then
                             Call FK01.FK01_FncToTopGamen(Me.Handle, "")
                             Exit Sub
                         End If
@@ -428,13 +428,13 @@ Partial Public Class FRM_C22_001
                         End With
 
                     Case enmDeleteFl.Jyu
-                        If FK03Jyu.m_SansyoForm IsNot Nothing Then
-                            FK03Jyu.m_SansyoForm.Dispose()
-                            FK03Jyu.m_SansyoForm = Nothing
+                        If OrderLookup.m_SansyoForm IsNot Nothing Then
+                            OrderLookup.m_SansyoForm.Dispose()
+                            OrderLookup.m_SansyoForm = Nothing
                         End If
-                        Dim pObjFK03Jyu As New List(Of FK03Jyu.gtypFK03Jyu)
+                        Dim pObjFK03Jyu As New List(Of OrderLookup.OrderRecord)
 
-                        If (FK03Jyu.ShowSansyo(Me, pObjFK03Jyu, FK03Jyu.genmFK03InitialCond_SyukkaFl.Any, False, False, FK03Jyu.genmFK03JyuInitialCond_LogData.OutOfUse, False) <> 0) Then
+                        If (OrderLookup.ShowSansyo(Me, pObjFK03Jyu, OrderLookup.genmFK03InitialCond_SyukkaFl.Any, False, False, OrderLookup.genmFK03JyuInitialCond_LogData.OutOfUse, False) <> 0) Then
                             Call FK01.FK01_FncToTopGamen(Me.Handle, "")
                             Exit Sub
                         End If

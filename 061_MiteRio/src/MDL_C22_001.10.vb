@@ -202,7 +202,7 @@ Partial Module MDL_C22_001
                         '得意先マスタの税処理区分チェックのため得意先コードが存在しないものはスルー
                         If CInt(PO_newRow("TokskLstIdx")) <> -1 Then
                             Select Case g_TokskLst(PO_newRow("TokskLstIdx")).TokskMst.TAX_PROC_FL
-                                Case FKDef.genmTaxProcFl.Seiki
+                                Case FKDef.genmTaxProcFl.SeiqSoto
                                     ' CInt throws on a non-numeric GENKAKE_FL. The Catch then
                                     ' returns -255 instead of recording a row error.
                                     If CInt(PO_newRow("GENKAKE_FL")) = FKDef.genmGenKakeFl.Cash Then
@@ -217,7 +217,7 @@ Partial Module MDL_C22_001
                         '仕入先マスタの税処理区分チェックのため仕入先コードが存在しないものはスルー
                         If CInt(PO_newRow("SirskLstIdx")) <> -1 Then
                             '仕入先には支払時外税が存在しないため、請求時内税に修正
-                            If g_SirskLst(PO_newRow("SirskLstIdx")).SirskMst.TAX_PROC_FL = FKDef.genmTaxProcFl.Seiki Then
+                            If g_SirskLst(PO_newRow("SirskLstIdx")).SirskMst.TAX_PROC_FL = FKDef.genmTaxProcFl.SeiqSoto Then
                                 If CInt(PO_newRow("GENKAKE_FL")) = FKDef.genmGenKakeFl.Cash Then
                                     AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "仕入先マスタの税処理区分が【支払時外税】と設定されている場合は現掛区分に【現金】は指定できません。")
                                     PO_blnErrFlg = True

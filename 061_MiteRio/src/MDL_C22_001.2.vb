@@ -12,7 +12,6 @@ Imports FK02
 
 
 Partial Module MDL_C22_001
-	Public Const C_CHR_LINE_SEPARATER_vbcrlf As String = ControlChars.CrLf
 
 #Region "摘要マスタのインポート用 LISTに追加"
 	''' <summary>
@@ -195,7 +194,7 @@ Partial Module MDL_C22_001
 
 				' Only NO_DATA and RTN_ERR stop here; any other return code falls through and the
 				' record is still added.
-				Select Case g_clsHinSyu.GetOneHinSyu("", PI_ImpCd.Trim, typHinSyu.HinSyuMst, PO_ErrMsg)
+				Select Case g_clsHinSyu.GetOneHinSyu(PI_ImpCd.Trim, typHinSyu.HinSyuMst, PO_ErrMsg)
 					Case ERR_NOERROR
 
 					Case MSG_NO_DATA_FOUND
@@ -258,7 +257,16 @@ Partial Module MDL_C22_001
 
 				typKazei.KazeiCd = PI_ImpCd.Trim
 
-				Select Case g_clsKazei.GetOneMst(PI_ImpCd.Trim, typKazei.KazeiMst, False, PO_ErrMsg, False)          '※受注移行の未登録課税区分を追加するときは、未登録課税区分も読み込む
+				'課税区分マスタの一覧から該当コードを探す
+				Dim lstKazei As New List(Of CLS_M01_Kazei.gtypKazeiHd)
+				Dim intKazeiRtn As Integer = g_clsKazei.GetMstLst(lstKazei, False, PO_ErrMsg, False)
+				If intKazeiRtn = ERR_NOERROR Then
+					intKazeiRtn = MSG_NO_DATA_FOUND
+					For Each typKazeiHd As CLS_M01_Kazei.gtypKazeiHd In lstKazei
+						If typKazeiHd.KAZEI = PI_ImpCd.Trim Then typKazei.KazeiMst = typKazeiHd : intKazeiRtn = ERR_NOERROR
+					Next
+				End If
+				Select Case intKazeiRtn          '※受注移行の未登録課税区分を追加するときは、未登録課税区分も読み込む
 					Case ERR_NOERROR
 
 					Case MSG_NO_DATA_FOUND

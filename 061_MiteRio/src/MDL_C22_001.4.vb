@@ -1,6 +1,5 @@
 Partial Module MDL_C22_001
 
-    Public Const C_CHR_LINE_SEPARATER_vbcrlf As String = ControlChars.CrLf 'ロケール依存でなくとも改行は == vbcrlf
 
     ''' <summary>
     ''' Returns 0 when the string passes and -255 otherwise. PO_ErrMsg is filled only when an

@@ -723,7 +723,7 @@ Partial Module MDL_C22_001
                         ' CStr of an enum member gives its numeric value, so the cell must hold
                         ' that number and not the member name. There is no blank default: an empty
                         ' cell fails as invalid, and the text stays in the row.
-                        Case CStr(FKDef.gentaiKbn.Genkin), CStr(FKDef.gentaiKbn.Kake)
+                        Case CStr(FKDef.genmGenKakeFl.Cash), CStr(FKDef.genmGenKakeFl.Kake)
 
                         Case Else
                             AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "現掛区分が不正です。")
@@ -743,8 +743,8 @@ Partial Module MDL_C22_001
                     Select Case CStr(PO_newRow("TAX_PROC_FL").ToString)
                         ' Only the five listed 税処理区分 values pass. Anything else, blank included,
                         ' is reported, and the text stays in the row.
-                        Case CStr(FKDef.zeiKbn.Jyutugaku), CStr(FKDef.zeiKbn.Hontaibetu), _
-                                            CStr(FKDef.zeiKbn.Touue), CStr(FKDef.zeiKbn.Tounuki), CStr(FKDef.zeiKbn.Hikazei)
+                        Case CStr(FKDef.genmTaxProcFl.SeiqSoto), CStr(FKDef.genmTaxProcFl.DenSoto), _
+                                            CStr(FKDef.genmTaxProcFl.DenUti), CStr(FKDef.genmTaxProcFl.DenMeisaiSoto), CStr(FKDef.genmTaxProcFl.Nasi)
 
                         Case Else
                             AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "税処理区分が不正です。")
@@ -1225,7 +1225,7 @@ Partial Module MDL_C22_001
                     Select Case CStr(PO_newRow("KAKOU_FL").ToString)
                         ' This follows the same enum rule as 現掛区分: the numeric value is required,
                         ' and a blank is rejected.
-                        Case CStr(FKDef.kakoFlag.Normal), CStr(FKDef.kakoFlag.Ari)
+                        Case CStr(FKDef.genmKakouFl.Sir), CStr(FKDef.genmKakouFl.Kakou)
 
                         Case Else
                             AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "加工伝票区分が不正です。")
@@ -1245,7 +1245,7 @@ Partial Module MDL_C22_001
                     Select Case CStr(PO_newRow("HTU_STATE").ToString)
                         ' The empty Case means these three states are accepted as they stand.
                         ' Blank is rejected.
-                        Case CStr(FKDef.htuState.Yotei), CStr(FKDef.htuState.Htu), CStr(FKDef.htuState.Nyuko)
+                        Case CStr(FKDef.genmHtuState.Mit), CStr(FKDef.genmHtuState.Htu), CStr(FKDef.genmHtuState.Sit)
                         ' NOP
                         Case Else
                             AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "発注状況が不正です。")

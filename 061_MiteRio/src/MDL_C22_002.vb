@@ -876,7 +876,7 @@ NEXT_LINE:
             Else
                 ' Even when TAN_CD comes from the customer master, the department and office still
                 ' come from the row's TanLstIdx.
-                If gunyINP_TAN_KBN = enmInpMan.TokskMst Then
+                If gunyINP_TAN_KBN = FKDef.genmInpTanKbn.Master Then
                     PO_HdStruct.TAN_CD = g_TokskLst(PI_ImpData("TokskLstIdx")).TokskMst.EIG_TNT_CD  '担当者コード
                     PO_HdStruct.BUKA_CD = g_TanLst(PI_ImpData("TanLstIdx")).TanMst.BUKA_CD.Trim '部課コード
                     PO_HdStruct.JIGYOU_CD = g_TanLst(PI_ImpData("TanLstIdx")).TanMst.JIGYOU_CD.Trim '事業所コード
@@ -1592,7 +1592,7 @@ NEXT_LINE:
             Next
 
             Select Case PO_HdStruct.TAX_PROC_FL
-                Case genmTaxProcFl.NoTouch, genmTaxProcFl.IkkatuUtiage, genmTaxProcFl.NoTax
+                Case genmTaxProcFl.DenSoto, genmTaxProcFl.DenUti, genmTaxProcFl.DenMeisaiSoto
                     '無変換以外 or 端数処理区分（税）が１伝票の自動計算のときは自動計算を行う
 
                     '伝票単位で消費税を計算

@@ -24,7 +24,7 @@ Module MDL_C22_003
     ''' reject the whole slip that key belongs to, not just the bad row.
     ''' </summary>
     Private m_ImpDataErrLst_Den As New List(Of typImpErr_Den)
-    Private m_JyuHdLst As New List(Of gtypJyuHd)                'Import分の受注データ
+    Private m_JyuHdLst As New List(Of CLS_D06_Jyu.gtypJyuHd)                'Import分の受注データ
     Private m_ImpErrLst As New List(Of typImpErr)           'インポートログファイルの内容
     Private m_ImpWrnLst As New List(Of typImpErr)           'インポートログファイルの内容
     ''' <summary>
@@ -114,7 +114,7 @@ Module MDL_C22_003
             If intRtn <> 0 Then Exit Function
 
             'メッセージPGM用
-            frmMsg = New FRM_COM09_001(PI_OwnerForm, True, "インポートファイルの読み込み", "登録する伝票データの内容を作成", "受注データの登録")
+            frmMsg = New FRM_COM09_001(PI_OwnerForm, True, New String() {"インポートファイルの読み込み", "登録する伝票データの内容を作成", "受注データの登録"})
 
             '1.インポート対象ファイルの読込み→レコード件数チェック
             '  取込対象テキストファイル内の全データをListに落とす
@@ -519,8 +519,8 @@ Module MDL_C22_003
 
         Dim i As Integer
         Dim j As Integer
-        Dim typJyuHd As New gtypJyuHd         '受注データヘッダー
-        Dim typJyuBd As New gtypJyuBd         '受注データ明細
+        Dim typJyuHd As New CLS_D06_Jyu.gtypJyuHd         '受注データヘッダー
+        Dim typJyuBd As New CLS_D06_Jyu.gtypJyuBd         '受注データ明細
         Dim strImpKey As String = ""
         Dim lngNo As Integer = 1
 
@@ -709,7 +709,7 @@ LoopEnd:
     '   作成：2011/05/23
     '**********************************************************************
     Private Function SetJyuStructForAdd(ByVal PI_ImpData As DataRow, _
-                                        ByRef PO_HdStruct As gtypJyuHd, _
+                                        ByRef PO_HdStruct As CLS_D06_Jyu.gtypJyuHd, _
                                         ByRef PO_ErrMsg As String) As Integer
 
         SetJyuStructForAdd = -255
@@ -925,8 +925,8 @@ LoopEnd:
     '   作成：2011/05/23
     '**********************************************************************
     Private Function SetJyuBdStructForAdd(ByRef PO_ImpData As DataRow, _
-                                          ByRef PO_HdStruct As gtypJyuHd, _
-                                          ByRef PO_BdStruct As gtypJyuBd, _
+                                          ByRef PO_HdStruct As CLS_D06_Jyu.gtypJyuHd, _
+                                          ByRef PO_BdStruct As CLS_D06_Jyu.gtypJyuBd, _
                                           ByVal PI_BodySeq As Integer, _
                                           ByRef PO_ErrMsg As String) As Integer
         Dim dateWK As String = ""
@@ -1227,8 +1227,8 @@ LoopEnd:
 
     '伝区が「490：適要」の場合はこっちを呼ぶ
     Private Function SetJyuBdStructForAdd_Tekiyou(ByRef PO_ImpData As DataRow, _
-                                                    ByRef PO_HdStruct As gtypJyuHd, _
-                                                    ByRef PO_BdStruct As gtypJyuBd, _
+                                                    ByRef PO_HdStruct As CLS_D06_Jyu.gtypJyuHd, _
+                                                    ByRef PO_BdStruct As CLS_D06_Jyu.gtypJyuBd, _
                                                     ByVal PI_BodySeq As Integer, _
                                                     ByRef PO_ErrMsg As String) As Integer
 
@@ -1320,13 +1320,13 @@ LoopEnd:
     ''' spreads the slip-level rounding back onto the lines, and for outside-tax modes appends one
     ''' tax line per rate.
     ''' </summary>
-    Private Function UpdateJyuStruct(ByRef PO_HdStruct As gtypJyuHd, _
-                                    ByVal PI_Toksk As gtypToksk, _
+    Private Function UpdateJyuStruct(ByRef PO_HdStruct As CLS_D06_Jyu.gtypJyuHd, _
+                                    ByVal PI_Toksk As CLS_M32_Toksk.gtypToksk, _
                                     ByVal PI_MaxBodySeq As Integer, _
                                     ByRef PO_ErrMsg As String) As Integer
 
         UpdateJyuStruct = -255
-        Dim typJyuBd As New gtypJyuBd
+        Dim typJyuBd As New CLS_D06_Jyu.gtypJyuBd
         Dim blnCalcDen As Boolean = False
         Dim strFlag As String = ""
         ' Tax lines get their own line numbers starting at gunyTAX_LAST_LINE_NO, separate from the
@@ -1565,7 +1565,7 @@ ExitCaller:
 
             m_ImpErrLst.Clear()
 
-            frmMsg = New FRM_COM09_001(PI_OwnerForm, True, "削除データの読み込み", "受注データの削除")
+            frmMsg = New FRM_COM09_001(PI_OwnerForm, True, New String() {"削除データの読み込み", "受注データの削除"})
 
             '__________処理件数を表示する
             frmMsg.ShowProgress(0, 0, 2)
@@ -1643,7 +1643,7 @@ ExitCaller:
                 GoTo ExitCaller
             End If
 
-            Dim arr_Jyu As New List(Of gtypJyuHd)
+            Dim arr_Jyu As New List(Of CLS_D06_Jyu.gtypJyuHd)
 
             intRtn = g_clsJyu.GetDenpyoLst(arr_Jyu, PO_ErrMsg, True)
             Select Case intRtn

@@ -139,7 +139,7 @@ Module MDL_C22_006
 
             'コンボボックスへの表示対象の伝区コードを指定して、電区マスタから読み込む
             '・仕入伝区：「if_tblTORIKOMI::F01」が１の電区コード（全データ取込区分=0 の場合）
-            rc = FK07.FK07_SetDenkuLst("1", g_DenkuAll, Nothing, PO_ErrMsg, FKDef.enmZipDenkuKbn_CD.SIR_ALL, "", False)
+            rc = FK07.FK07_SetDenkuLst("1", g_DenkuAll, Nothing, PO_ErrMsg, MstDef.defFindSiyoKbn.All, "", False)
             ' 15 is reported as missing purchase slip-type master data. Any other non-zero code
             ' aborts with -255 and whatever PO_ErrMsg FK07 set.
             Select Case rc

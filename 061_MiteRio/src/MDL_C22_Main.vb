@@ -18,6 +18,47 @@ Module MDL_C22_Main
 	Public m_insCnt As Integer           'Re-Work 170801 Award No.370
 	Public m_updCnt As Integer           'Re-Work 170801 Award No.370
 
+    '戻り値
+    Public Const C_RET_NORMAL As Integer = 0            '正常
+    Public Const C_ERR_NONE As Integer = 0              'エラーなし
+    Public Const C_ERR_WARNING As Integer = 15          '該当データなし
+    Public Const C_ERR_NOMATCHMSTDATA As Integer = 15   'マスタに該当データなし
+    Public Const C_ERR_UNKNOWN As Integer = -255        '想定外エラー
+    Public Const C_ERR_FATALERROR As Integer = -255     '致命的エラー
+    Public Const C_ERR_ERRMSG_DISPED As Integer = -999  'エラーメッセージ表示済み
+    Public Const C_ERR_EXIST_ERROR_LOG As Integer = -50 'データエラー（エラーログ作成）
+    Public Const C_DATA_ERR As Integer = -50            'データエラー（エラーログを作成した場合）
+    Public Const C_ERR_HANDLING As Integer = -100       'キャンセル
+    Public Const C_INTERRUPTION As Integer = -150       '割り込み
+    Public Const ERR_NOERROR As Integer = 0             'エラーなし
+    Public Const MSG_NO_DATA_FOUND As Integer = 15      '該当データなし
+    Public Const ERR_OVERFLOW As Integer = 15           '行エラー（マスタに存在しない）
+    Public Const ERR_SYSTEM As Integer = -255           'システムエラー
+    Public Const RTN_ERR As Integer = Com01Def.C_ERR    'エラー
+    Public Const C_INT_NOTSET_INDEX As Integer = -1     'インデックス未設定
+
+    '一括削除の結果
+    Public Enum eInportDeleteResult
+        _処理成功 = 0
+        _一部不具合有り = 10
+        _無いエラー = 15
+        _一定件数以上のエラー = -50
+        _回線切断 = -150
+        _致命的なエラー = -255
+        _Cancel = 100
+    End Enum
+
+    '取込区分（IMPORT_FL）
+    Public Enum eImportDataFrom
+        _イメージデータインポート = 1
+    End Enum
+
+    '諸経費区分（品名マスタ SYOKEIHI_FL）
+    Public Enum genmShokeihiFl
+        Tujo = 0
+        Syokeihi = 1
+    End Enum
+
     'インポートデータ対象件数
     Structure gtypSyoriCnt
         '"読込件数"
@@ -53,6 +94,7 @@ Module MDL_C22_Main
         Sir
         Nyk
         Sha
+        Nkn
     End Enum
 
 

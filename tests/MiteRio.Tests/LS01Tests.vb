@@ -70,4 +70,28 @@ Public Class LS01Tests
         Assert.True(MDL_LS01_001.SetDefaultJoken("LS01存在しない条件", msg) < 0)
     End Sub
 
+    <Fact>
+    Public Sub Syosai_dialog_OK_writes_the_changed_condition_back()
+        Dim msg As String = ""
+        Const C_JOKEN As String = "仕入先別発注明細表(１行形式)"
+        MDL_LS01_Main.m_defaultJoken.Clear()
+        MDL_LS01_Main.m_defaultJoken.Add(C_JOKEN)
+        Assert.True(MDL_LS01_001.SetDefaultJoken(C_JOKEN, msg) = 0, msg)
+        Using frm As New FRM_LS01_002(C_JOKEN)
+            Assert.NotEqual(DialogResult.Abort, frm.DialogResult)
+            '詳細設定で発注No範囲と納品状態を変えて OK
+            frm.txtHtuNoFr.Text = "98201"
+            frm.txtHtuNoTo.Text = "98202"
+            frm.radNouhinZan.Checked = True
+            frm.Show(m_owner)
+            frm.btnOk.PerformClick()
+            Assert.Equal(DialogResult.OK, frm.DialogResult)
+        End Using
+        Assert.Equal(C_JOKEN, MDL_LS01_Main.m_curJoken.JokenNm)
+        Assert.Equal("98201", MDL_LS01_Main.m_curJoken.HtuNoFr)
+        Assert.Equal("98202", MDL_LS01_Main.m_curJoken.HtuNoTo)
+        Assert.Equal(MDL_LS01_001.enmJokenNouhin.Zan, MDL_LS01_Main.m_curJoken.NouhinState)
+        Assert.True(MDL_LS01_Main.m_curJoken.Hyoji_1.Count > 0)
+    End Sub
+
 End Class

@@ -62,6 +62,24 @@ Public Class LZ01Tests
     End Sub
 
     <Fact>
+    Public Sub GetGokeiData_totals_in_and_out()
+        Dim ds As New DataSet, msg As String = ""
+        SetJoken("入出庫合計表")
+        '画面と同じく、集計の前に処理中画面を作る(合計行の集計が中止ボタンを見る)
+        MDL_LZ01_Main.m_frmSyori = New FRM_COM09_001(Nothing, True, New String() {"データ取得中"})
+        Assert.True(MDL_LZ01_001.GetGokeiData(MDL_LZ01_Main.m_curJoken, ds, msg) = 0, msg)
+        Dim dt As DataTable = ds.Tables(0)
+        Assert.True(dt.Rows.Count > 0)
+        '最後の行は会社計: 入庫 5、出庫 3
+        Dim total As DataRow = dt.Rows(dt.Rows.Count - 1)
+        Assert.EndsWith("計＊", CStr(total("KEY1_CD")))
+        Assert.Equal(5D, CDec(total("INSU_NYU")))
+        Assert.Equal(3D, CDec(total("INSU_SYU")))
+        MDL_LZ01_Main.m_frmSyori.Dispose()
+        MDL_LZ01_Main.m_frmSyori = Nothing
+    End Sub
+
+    <Fact>
     Public Sub GetExportData_reads_the_chosen_columns()
         Dim ds As New DataSet, msg As String = ""
         SetJoken("処理別入出庫明細表")
