@@ -403,7 +403,7 @@ Module MDL_F01_Chokuso
                         '各マスタに追加する情報の再定義　使われる項目のみ
                         'レコードの存在チェック
                         m_existMyRec = False
-                        ' Com01Def.C_OK means the row exists and Com01Def.C_ERR_NODATA means a new
+                        ' Com01Def.C_OK means the row exists and Com01Def.Com01Err.NoMyRec means a new
                         ' code. Any other result aborts with the message set by the call.
                         rtnSub = m_clsChokuso.FncLockMyRec(PO_Struct.CD, PO_ErrMsg, -1)
                         If rtnSub = Com01Def.C_OK Then
@@ -417,7 +417,7 @@ Module MDL_F01_Chokuso
                             ' All finds the record whatever its 使用区分, so a code marked as unused
                             ' is updated rather than inserted again.
                             If rtnSub < Com01Def.C_OK Then Exit Try
-                        ElseIf rtnSub = Com01Def.C_ERR_NODATA Then
+                        ElseIf rtnSub = Com01Def.Com01Err.NoMyRec Then
                             m_existMyRec = False
                         Else
                             Exit Try

@@ -667,7 +667,7 @@ Module MDL_F01_Hin
                             If wkCode < Com01Def.FUNCTION_NORMAL_CODE Then
                                 Exit Try
                             End If
-                        ElseIf wkCode = Com01Def.Com01Err.Inv Then
+                        ElseIf wkCode = Com01Def.Com01Err.NoMyRec Then
                             m_existMyRec = False
                         Else
                             Exit Try

@@ -16,6 +16,8 @@ Public Module Com01Def
         Err = -1
         ''' <summary>ロックエラー(他端末で使用中、タイムアウト)</summary>
         LockErr = -2
+        ''' <summary>自分のレコードが無い(マスタクラスの FncLockMyRec: 新規のコード)</summary>
+        NoMyRec = -150
         ''' <summary>主キー重複エラー</summary>
         PrKeyErr = -3
     End Enum
