@@ -7,6 +7,8 @@ Public Class C22Tests
     Implements IDisposable
 
     Private Const C_TOKSK As String = "TC22T"
+    Private Const C_SOUKO As String = "TC22"
+    Private m_c03 As DataSet
     Private ReadOnly m_dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "c22test")
     Private ReadOnly m_owner As New Form
 
@@ -15,11 +17,26 @@ Public Class C22Tests
         FK01.gstrPgID = "C22"
         Cleanup()
         FK01.gcnnMain.RunSql("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, SEQSK_CD, EIG_TNT_CD, SIME_TYPE, SIME_YMD1) VALUES ('0001', '" & C_TOKSK & "', N'テスト得意先', N'テスト', '" & C_TOKSK & "', '9999', 0, 31)", 0)
+        FK01.gcnnMain.RunSql("INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_NM1, SIRSK_RM, SIHSK_CD, EIG_TNT_CD, SIME_TYPE, SIME_YMD1) VALUES ('0001', '" & C_TOKSK & "', N'テスト仕入先', N'テスト', '" & C_TOKSK & "', '9999', 0, 31)", 0)
+        FK01.gcnnMain.RunSql("INSERT INTO M50_SOUKO (KAISYA_CD, SOUKO_CD, SOUKO_NM, SOUKO_RM) VALUES ('0001', '" & C_SOUKO & "', N'テスト倉庫', N'テスト倉庫')", 0)
+        FK01.gcnnMain.RunSql("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM) VALUES ('0001', '" & C_TOKSK & "', N'テスト品')", 0)
         IO.Directory.CreateDirectory(m_dir)
+        '採番（C03）は Dispose で元に戻す
+        m_c03 = New DataSet
+        FK01.gcnnMain.ExecuteAdapter("SELECT DEN_BNR_CD, DATA_NO, EIQ_NO FROM C03_SAIBANOYA WHERE KAISYA_CD = '0001'", m_c03, "")
         '画面の生成時と同じマスタ・伝票クラス
         MDL_C22_001.g_clsToksk = New CLS_M32_Toksk(FK01.gcnnMain)
         MDL_C22_001.g_clsTan = New CLS_M29_Tanto(FK01.gcnnMain)
         MDL_C22_001.g_clsNyk = New CLS_D71_Nyk(FK01.gcnnMain)
+        MDL_C22_001.g_clsSirsk = New CLS_M42_Sirsk(FK01.gcnnMain)
+        MDL_C22_001.g_clsHin = New CLS_M52_Hin(FK01.gcnnMain)
+        MDL_C22_001.g_clsMit = New CLS_D01_Mit(FK01.gcnnMain)
+        MDL_C22_001.g_clsJyu = New CLS_D06_Jyu(FK01.gcnnMain)
+        MDL_C22_001.g_clsUri = New CLS_D11_Uri(FK01.gcnnMain)
+        MDL_C22_001.g_clsHtu = New CLS_D21_Htu(FK01.gcnnMain)
+        MDL_C22_001.g_clsSir = New CLS_D31_Sir(FK01.gcnnMain)
+        MDL_C22_001.g_clsSha = New CLS_D81_Sha(FK01.gcnnMain)
+        MDL_C22_001.g_clsHinSyu = New CLS_M62_HinSyu(FK01.gcnnMain)
         MDL_C22_001.g_clsKaisyu = New CLS_M23_Kaisyu(FK01.gcnnMain)
         MDL_C22_001.g_clsKazei = New CLS_M01_Kazei(FK01.gcnnMain)
         '画面の Load と同じ準備（採番方法・項目定義・マスタのキャッシュ）
@@ -31,12 +48,29 @@ Public Class C22Tests
         MDL_C22_001.g_TekiyouLst = New List(Of MDL_C22_001.typTekiyou)
         MDL_C22_001.g_KozaLst = New List(Of MDL_C22_001.typKoza)
         MDL_C22_001.g_TikuLst = New List(Of MDL_C22_001.typTiku)
+        MDL_C22_001.g_HinLst = New List(Of MDL_C22_001.typHin)
+        MDL_C22_001.g_SirskLst = New List(Of MDL_C22_001.typSir)
+        MDL_C22_001.g_NounyuLst = New List(Of MDL_C22_001.typNou)
+        MDL_C22_001.g_ChokusoLst = New List(Of MDL_C22_001.typCho)
+        MDL_C22_001.g_SoukoLst = New List(Of MDL_C22_001.typSouko)
+        MDL_C22_001.g_HinSyuLst = New List(Of MDL_C22_001.typHinSyu)
+        MDL_C22_001.g_KazeiLst = New List(Of MDL_C22_001.typKazei)
         MDL_C22_001.m_joken.Initialize()
         MDL_C22_001.m_joken.TorikomiErrType = MDL_C22_001.enmTorikomiErrType.AllErr
         MDL_C22_Main.m_taisyo = MDL_C22_Main.enmTaisyo.Nyk
     End Sub
 
     Private Sub Cleanup()
+        For Each t As String() In New String()() {
+                New String() {"D02_MIT_BD", "D01_MIT_HD", "MDATA_NO", "TOKSK_CD"}, New String() {"D07_JYU_BD", "D06_JYU_HD", "JDATA_NO", "TOKSK_CD"},
+                New String() {"D12_URI_BD", "D11_URI_HD", "DATA_NO", "TOKSK_CD"}, New String() {"D22_HTU_BD", "D21_HTU_HD", "HDATA_NO", "SIRSK_CD"},
+                New String() {"D32_SIR_BD", "D31_SIR_HD", "DATA_NO", "SIRSK_CD"}, New String() {"D82_SHA_BD", "D81_SHA_HD", "DATA_NO", "SIRSK_CD"}}
+            FK01.gcnnMain.RunSql("DELETE FROM " & t(0) & " WHERE KAISYA_CD = '0001' AND " & t(2) & " IN (SELECT " & t(2) & " FROM " & t(1) & " WHERE KAISYA_CD = '0001' AND " & t(3) & " = '" & C_TOKSK & "')", 0)
+            FK01.gcnnMain.RunSql("DELETE FROM " & t(1) & " WHERE KAISYA_CD = '0001' AND " & t(3) & " = '" & C_TOKSK & "'", 0)
+        Next
+        FK01.gcnnMain.RunSql("DELETE FROM M42_SIRSK WHERE KAISYA_CD = '0001' AND SIRSK_CD = '" & C_TOKSK & "'", 0)
+        FK01.gcnnMain.RunSql("DELETE FROM M50_SOUKO WHERE KAISYA_CD = '0001' AND SOUKO_CD = '" & C_SOUKO & "'", 0)
+        FK01.gcnnMain.RunSql("DELETE FROM M52_HIN WHERE KAISYA_CD = '0001' AND HIN_CD = '" & C_TOKSK & "'", 0)
         FK01.gcnnMain.RunSql("DELETE FROM D72_NYUKN_BD WHERE KAISYA_CD = '0001' AND DATA_NO IN (SELECT DATA_NO FROM D71_NYUKN_HD WHERE KAISYA_CD = '0001' AND TOKSK_CD = '" & C_TOKSK & "')", 0)
         FK01.gcnnMain.RunSql("DELETE FROM D71_NYUKN_HD WHERE KAISYA_CD = '0001' AND TOKSK_CD = '" & C_TOKSK & "'", 0)
         FK01.gcnnMain.RunSql("DELETE FROM M32_TOKSK WHERE KAISYA_CD = '0001' AND TOKSK_CD = '" & C_TOKSK & "'", 0)
@@ -44,6 +78,11 @@ Public Class C22Tests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Cleanup()
+        If m_c03 IsNot Nothing AndAlso m_c03.Tables.Count > 0 Then
+            For Each r As DataRow In m_c03.Tables(0).Rows
+                FK01.gcnnMain.RunSql("UPDATE C03_SAIBANOYA SET DATA_NO = " & CInt(r("DATA_NO")) & ", EIQ_NO = " & CInt(r("EIQ_NO")) & " WHERE KAISYA_CD = '0001' AND DEN_BNR_CD = '" & CStr(r("DEN_BNR_CD")) & "'", 0)
+            Next
+        End If
         m_owner.Dispose()
     End Sub
 
@@ -107,6 +146,74 @@ Public Class C22Tests
         Dim cnt As New MDL_C22_Main.gtypSyoriCnt, msg As String = ""
         Dim rtn As Integer = Import(New String() {Header(), Row("", "10000")}, cnt, msg)
         Assert.Equal(-50, rtn)
+    End Sub
+
+    '--- 支払: 既定の項目並び（m_Koumoku）でCSVを作る
+    Private Function WriteCsv(ByVal PI_Name As String, ByVal PI_Kmk As List(Of MDL_C22_001.KoumokuDef), ByVal PI_Rows As Dictionary(Of String, String)()) As String
+        Dim lines As New List(Of String)
+        lines.Add(String.Join(",", PI_Kmk.Select(Function(k) k.ID)))
+        For Each r As Dictionary(Of String, String) In PI_Rows
+            lines.Add(String.Join(",", PI_Kmk.Select(Function(k) If(r.ContainsKey(k.ID), r(k.ID), ""))))
+        Next
+        Dim path As String = IO.Path.Combine(m_dir, PI_Name & ".csv")
+        IO.File.WriteAllLines(path, lines.ToArray(), New Text.UTF8Encoding(False))
+        Return path
+    End Function
+
+    Private Function Slip(ByVal ParamArray PI_Kv As String()) As Dictionary(Of String, String)
+        Dim d As New Dictionary(Of String, String)
+        d("DEN_YMD") = Format(Today, "yyyyMMdd")
+        For i As Integer = 0 To PI_Kv.Length - 2 Step 2
+            d(PI_Kv(i)) = PI_Kv(i + 1)
+        Next
+        Return d
+    End Function
+
+    Private Function Why(ByVal PI_Rtn As Integer, ByVal PI_Msg As String) As String
+        Dim log As String = ""
+        For Each f As String In IO.Directory.GetFiles(m_dir, "*.txt")
+            log &= " [" & IO.Path.GetFileName(f) & "] " & IO.File.ReadAllText(f)
+        Next
+        Return PI_Rtn & ":" & PI_Msg & " / " & String.Join("/", MDL_C22_Main.g_Errmsg.Select(Function(e) e.strErrMsg)) & log
+    End Function
+
+    Private Function Count(ByVal PI_Table As String, ByVal PI_CdCol As String) As Integer
+        Dim n As Integer = 0
+        FK01.gcnnMain.RunSql("UPDATE " & PI_Table & " SET IMPORT_FL = IMPORT_FL WHERE KAISYA_CD = '0001' AND " & PI_CdCol & " = '" & C_TOKSK & "'", n)
+        Return n
+    End Function
+
+    Private Function LogPath(ByVal PI_Name As String) As String
+        Return IO.Path.Combine(m_dir, PI_Name)
+    End Function
+
+    Private Sub ClearLogs()
+        For Each f As String In IO.Directory.GetFiles(m_dir, "*.txt")
+            IO.File.Delete(f)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub Payments_are_imported_and_bulk_deleted()
+        ClearLogs()
+        MDL_C22_Main.m_taisyo = MDL_C22_Main.enmTaisyo.Sha
+        Dim cnt As New MDL_C22_Main.gtypSyoriCnt, msg As String = "", wrn As String = ""
+        Dim path As String = WriteCsv("sha", MDL_C22_001.m_Koumoku.Koumoku_Sha, {Slip("SIHSK_CD", C_TOKSK, "DENKU_CD", "310", "KIN", "8000")})
+        Dim rtn As Integer = MDL_C22_008.DataImportSha(m_owner, path, True, LogPath("err.txt"), LogPath("sha_未処理伝票.txt"), LogPath("jikko.txt"),
+                                                        MDL_C22_Main.enmCharactorCode.utf8, ","c, cnt, msg, wrn)
+        Assert.True(rtn = 0, Why(rtn, msg))
+        Assert.Equal(1, Count("D81_SHA_HD", "SIRSK_CD"))
+        With MDL_C22_001.g_clsSha.m_Joken
+            .Initialize()
+            .DenNo_Fr = "" : .DenNo_To = ""
+            .ImportFl = MDL_C22_Main.eImportDataFrom._イメージデータインポート
+            .Trk_Ymd_Fr = Format(Today, "yyyy/MM/dd") & " 00:00:00"
+            .Trk_Ymd_To = Format(Today, "yyyy/MM/dd") & " 23:59:59"
+            .OrderBy = "SH.DEN_YMD DESC, SH.DATA_NO DESC"
+        End With
+        rtn = MDL_C22_008.DataDeleteSha(m_owner, LogPath("delerr.txt"), msg)
+        Assert.True(rtn = MDL_C22_Main.eInportDeleteResult._処理成功, Why(rtn, msg))
+        Assert.Equal(0, Count("D81_SHA_HD", "SIRSK_CD"))
     End Sub
 
 End Class
