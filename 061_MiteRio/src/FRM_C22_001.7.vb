@@ -182,7 +182,7 @@ Partial Public Class FRM_C22_001
                 .Trk_Ymd_Fr = Me.txtTorikomiYmdFr.Text.Trim & " 00:00:00"
                 .Trk_Ymd_To = Me.txtTorikomiYmdTo.Text.Trim & " 23:59:59"
                 '並べ順
-                .OrderBy = "UH.DEN_YMD DESC, UH.DATA_NO DESC" 'だいたい新しい行（最大仮伝票№）が頭にくるように
+                .OrderBy = "D11.DEN_YMD DESC, D11.DATA_NO DESC" 'だいたい新しい行（最大仮伝票№）が頭にくるように
             End With
 
             'エラーログのパス作成

@@ -16,8 +16,8 @@ Public Class C22Tests
         ProgramRunner.InitFK01()
         FK01.gstrPgID = "C22"
         Cleanup()
-        FK01.gcnnMain.RunSql("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, SEQSK_CD, EIG_TNT_CD, SIME_TYPE, SIME_YMD1) VALUES ('0001', '" & C_TOKSK & "', N'テスト得意先', N'テスト', '" & C_TOKSK & "', '9999', 0, 31)", 0)
-        FK01.gcnnMain.RunSql("INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_NM1, SIRSK_RM, SIHSK_CD, EIG_TNT_CD, SIME_TYPE, SIME_YMD1) VALUES ('0001', '" & C_TOKSK & "', N'テスト仕入先', N'テスト', '" & C_TOKSK & "', '9999', 0, 31)", 0)
+        FK01.gcnnMain.RunSql("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, SEQSK_CD, EIG_TNT_CD, SIME_TYPE, SIME_YMD1) VALUES ('0001', '" & C_TOKSK & "', N'テスト得意先', N'テスト', '" & C_TOKSK & "', '9999', 0, 99)", 0)
+        FK01.gcnnMain.RunSql("INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_NM1, SIRSK_RM, SIHSK_CD, EIG_TNT_CD, SIME_TYPE, SIME_YMD1) VALUES ('0001', '" & C_TOKSK & "', N'テスト仕入先', N'テスト', '" & C_TOKSK & "', '9999', 0, 99)", 0)
         FK01.gcnnMain.RunSql("INSERT INTO M50_SOUKO (KAISYA_CD, SOUKO_CD, SOUKO_NM, SOUKO_RM) VALUES ('0001', '" & C_SOUKO & "', N'テスト倉庫', N'テスト倉庫')", 0)
         FK01.gcnnMain.RunSql("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM) VALUES ('0001', '" & C_TOKSK & "', N'テスト品')", 0)
         IO.Directory.CreateDirectory(m_dir)
@@ -41,6 +41,7 @@ Public Class C22Tests
         MDL_C22_001.g_clsKazei = New CLS_M01_Kazei(FK01.gcnnMain)
         '画面の Load と同じ準備（採番方法・項目定義・マスタのキャッシュ）
         Dim msg As String = ""
+        Assert.True(MDL_FK14.FK14_SetKazeiInfo(MDL_C22_001.g_KazeiAll, msg) = 0, msg)
         Assert.True(MDL_C22_001.GetSaibanHou(msg) = 0, msg)
         Assert.True(MDL_C22_001.GetKoumoku(msg) = 0, msg)
         MDL_C22_001.g_TokskLst = New List(Of MDL_C22_001.typTok)
@@ -214,6 +215,105 @@ Public Class C22Tests
         rtn = MDL_C22_008.DataDeleteSha(m_owner, LogPath("delerr.txt"), msg)
         Assert.True(rtn = MDL_C22_Main.eInportDeleteResult._処理成功, Why(rtn, msg))
         Assert.Equal(0, Count("D81_SHA_HD", "SIRSK_CD"))
+    End Sub
+
+    '--- 見積・受注・売上・発注・仕入: 画面の Load と同じ課税区分を読んでから取り込み、同じ削除条件で一括削除
+    Private m_msg As String = "", m_wrn As String = ""
+
+    Private Function Den(ByVal PI_Cd As String, ByVal PI_Denku As String, ByVal PI_Insu As String, ByVal PI_Tanka As String) As Dictionary(Of String, String)
+        Return Slip("TOKSK_CD", C_TOKSK, "SIRSK_CD", C_TOKSK, "DENKU_CD", PI_Denku, "SOUKO_CD", C_SOUKO, "HIN_CD", C_TOKSK,
+                    "INSU", PI_Insu, "SURYO", PI_Insu, "TANKA", PI_Tanka, "NOUKI_YMD", Format(Today, "yyyyMMdd"), "BD_NOUKI_YMD", Format(Today, "yyyyMMdd"), "TNT_CD", "9999")
+    End Function
+
+    Private Sub ImportTwo(ByVal PI_Name As String, ByVal PI_Kmk As List(Of MDL_C22_001.KoumokuDef), ByVal PI_Denku As String,
+                          ByVal PI_Import As Func(Of String, MDL_C22_Main.gtypSyoriCnt, String, Integer))
+        ClearLogs()
+        Dim path As String = WriteCsv(PI_Name, PI_Kmk, {Den(C_TOKSK, PI_Denku, "2", "100"), Den(C_TOKSK, PI_Denku, "3", "50")})
+        Dim rtn As Integer = PI_Import(path, New MDL_C22_Main.gtypSyoriCnt, "")
+        Assert.True(rtn = 0, Why(rtn, m_msg))
+    End Sub
+
+    Private Sub Today_s(ByRef PO_Fr As String, ByRef PO_To As String)
+        PO_Fr = Format(Today, "yyyy/MM/dd") & " 00:00:00"
+        PO_To = Format(Today, "yyyy/MM/dd") & " 23:59:59"
+    End Sub
+
+    Private Function Run(ByVal PI_Taisyo As MDL_C22_Main.enmTaisyo, ByVal PI_Import As Func(Of String, String, String, String, MDL_C22_Main.gtypSyoriCnt, Integer)) As Func(Of String, MDL_C22_Main.gtypSyoriCnt, String, Integer)
+        MDL_C22_Main.m_taisyo = PI_Taisyo
+        Return Function(path, cnt, msg) PI_Import(path, LogPath("err.txt"), LogPath("imp_未処理伝票.txt"), LogPath("jikko.txt"), cnt)
+    End Function
+
+    <Fact>
+    Public Sub Quotations_orders_and_sales_are_imported_and_bulk_deleted()
+        Dim fr As String = "", t As String = ""
+        Today_s(fr, t)
+        ImportTwo("mit", MDL_C22_001.m_Koumoku.Koumoku_Mit, "C10", Run(MDL_C22_Main.enmTaisyo.Mit,
+            Function(p, e, u, j, c) MDL_C22_002.DataImportMit(m_owner, p, True, e, u, j, MDL_C22_Main.enmCharactorCode.utf8, ","c, c, m_msg, m_wrn)))
+        Assert.Equal(1, Count("D01_MIT_HD", "TOKSK_CD"))
+        ImportTwo("jyu", MDL_C22_001.m_Koumoku.Koumoku_Jyu, "410", Run(MDL_C22_Main.enmTaisyo.Jyu,
+            Function(p, e, u, j, c) MDL_C22_003.DataImportJyu(m_owner, p, True, e, u, j, MDL_C22_Main.enmCharactorCode.utf8, ","c, c, m_msg, m_wrn)))
+        Assert.Equal(1, Count("D06_JYU_HD", "TOKSK_CD"))
+        ImportTwo("uri", MDL_C22_001.m_Koumoku.Koumoku_Uri, "510", Run(MDL_C22_Main.enmTaisyo.Uri,
+            Function(p, e, u, j, c) MDL_C22_004.DataImportUri(m_owner, p, True, e, u, j, MDL_C22_Main.enmCharactorCode.utf8, ","c, c, m_msg, m_wrn)))
+        Assert.Equal(1, Count("D11_URI_HD", "TOKSK_CD"))
+
+        With MDL_C22_001.g_clsMit.m_Joken
+            .Initialize() : .ImportFl = 1 : .Trk_Ymd_Fr = fr : .Trk_Ymd_To = t : .OrderBy = "MH.DEN_YMD DESC, MH.MDATA_NO DESC"
+        End With
+        Assert.True(MDL_C22_002.DataDeleteEst(m_owner, LogPath("delerr.txt"), m_msg) = MDL_C22_Main.eInportDeleteResult._処理成功, Why(-1, m_msg))
+        With MDL_C22_001.g_clsJyu.m_Joken
+            .Initialize() : .ImportFl = MDL_C22_Main.eImportDataFrom._イメージデータインポート : .JyuNo_Fr = "" : .JyuNo_To = ""
+            .Trk_Ymd_Fr = fr : .Trk_Ymd_To = t : .OrderBy = "JH.DEN_YMD DESC, JH.JDATA_NO DESC"
+        End With
+        Assert.True(MDL_C22_003.DataDeleteJyu(m_owner, LogPath("delerr.txt"), m_msg) = MDL_C22_Main.eInportDeleteResult._処理成功, Why(-1, m_msg))
+        With MDL_C22_001.g_clsUri.m_Joken
+            .Initialize() : .ImportFl = MDL_C22_Main.eImportDataFrom._イメージデータインポート : .DenNo_Fr = "" : .DenNo_To = ""
+            .Trk_Ymd_Fr = fr : .Trk_Ymd_To = t : .OrderBy = "D11.DEN_YMD DESC, D11.DATA_NO DESC"
+        End With
+        Assert.True(MDL_C22_004.DataDeleteUri(m_owner, LogPath("delerr.txt"), m_msg) = MDL_C22_Main.eInportDeleteResult._処理成功, Why(-1, m_msg))
+        Assert.Equal(0, Count("D01_MIT_HD", "TOKSK_CD") + Count("D06_JYU_HD", "TOKSK_CD") + Count("D11_URI_HD", "TOKSK_CD"))
+    End Sub
+
+    <Fact>
+    Public Sub Purchase_orders_and_purchases_are_imported_and_bulk_deleted()
+        Dim fr As String = "", t As String = ""
+        Today_s(fr, t)
+        ImportTwo("htu", MDL_C22_001.m_Koumoku.Koumoku_Htu, "010", Run(MDL_C22_Main.enmTaisyo.Htu,
+            Function(p, e, u, j, c) MDL_C22_005.DataImportHtu(m_owner, p, True, e, u, j, MDL_C22_Main.enmCharactorCode.utf8, ","c, c, m_msg, m_wrn)))
+        Assert.Equal(1, Count("D21_HTU_HD", "SIRSK_CD"))
+        ImportTwo("sir", MDL_C22_001.m_Koumoku.Koumoku_Sir, "110", Run(MDL_C22_Main.enmTaisyo.Sir,
+            Function(p, e, u, j, c) MDL_C22_006.DataImportSir(m_owner, p, True, e, u, j, MDL_C22_Main.enmCharactorCode.utf8, ","c, c, m_msg, m_wrn)))
+        Assert.Equal(1, Count("D31_SIR_HD", "SIRSK_CD"))
+        With MDL_C22_001.g_clsHtu.m_Joken
+            .Initialize() : .ImportFl = MDL_C22_Main.eImportDataFrom._イメージデータインポート : .HtuNo_Fr = "" : .HtuNo_To = ""
+            .Trk_Ymd_Fr = fr : .Trk_Ymd_To = t : .OrderBy = "HH.DEN_YMD DESC, HH.HDATA_NO DESC"
+        End With
+        Assert.True(MDL_C22_005.DataDeleteHtu(m_owner, LogPath("delerr.txt"), m_msg) = MDL_C22_Main.eInportDeleteResult._処理成功, Why(-1, m_msg))
+        With MDL_C22_001.g_clsSir.m_Joken
+            .Initialize() : .ImportFl = MDL_C22_Main.eImportDataFrom._イメージデータインポート : .DenNo_Fr = "" : .DenNo_To = ""
+            .Trk_Ymd_Fr = fr : .Trk_Ymd_To = t : .OrderBy = "SH.DEN_YMD DESC, SH.DATA_NO DESC"
+        End With
+        Assert.True(MDL_C22_006.DataDeleteSir(m_owner, LogPath("delerr.txt"), m_msg) = MDL_C22_Main.eInportDeleteResult._処理成功, Why(-1, m_msg))
+        Assert.Equal(0, Count("D21_HTU_HD", "SIRSK_CD") + Count("D31_SIR_HD", "SIRSK_CD"))
+    End Sub
+
+    <Fact>
+    Public Sub Item_order_setting_is_saved_and_read_back()
+        MDL_C22_Main.m_taisyo = MDL_C22_Main.enmTaisyo.Nyk
+        Dim before As String() = MDL_C22_001.m_Koumoku.Koumoku_Nyk.Select(Function(k) k.ID).ToArray()
+        Try
+            Using f As New FRM_C22_002
+                f.Show()
+                f.spdOutputItem.ActiveSheet.SetActiveCell(0, 0)
+                f.btnMoveDown.PerformClick()
+                f.btnOk.PerformClick()
+                Assert.Equal(DialogResult.OK, f.DialogResult)
+            End Using
+            Assert.Equal(before(1), MDL_C22_001.m_Koumoku.Koumoku_Nyk(0).ID)
+            Assert.Equal(before(0), MDL_C22_001.m_Koumoku.Koumoku_Nyk(1).ID)
+        Finally
+            FK01.gcnnMain.RunSql("DELETE FROM C15_UNYO WHERE KAISYA_CD = '0001' AND PG_ID = 'C22' AND UNYO_KEY = 'Koumoku_Nyk'", 0)
+        End Try
     End Sub
 
 End Class
