@@ -296,7 +296,7 @@ namespace MiteRio
 					}
 					else
 					{
-						Com09.SetFocusToNextControl(this, this.pnlHd);
+						Com09.SetFocusToNextControl(this, this.pnlHd, true, true, true);
 					}
 
 					TargetCtrl = null;
@@ -566,7 +566,7 @@ namespace MiteRio
 					}
 					else
 					{
-						Com09.SetFocusToNextControl(this, this.pnlHd);
+						Com09.SetFocusToNextControl(this, this.pnlHd, true, true, true);
 					}
 
 					TargetCtrl = null;
@@ -967,7 +967,7 @@ namespace MiteRio
 					}
 					else
 					{
-						Com09.SetFocusToNextControl(this, this.pnlHd);
+						Com09.SetFocusToNextControl(this, this.pnlHd, true, true, true);
 					}
 
 					TargetCtrl = null;
