@@ -130,7 +130,7 @@ namespace MiteRio
                 {
                     if (Versioned.IsNumeric(RuntimeHelpers.GetObjectValue(m_curEditor.Tag)))
                     {
-                        if (Conversions.ToInteger(m_curEditor.Tag) == (int)SpdFldIdx.TANKA)
+                        if (Conversions.ToInteger(m_curEditor.Tag) == (int)fldId.TANKA)
                         {
                             // The automatic F4 lookup fires only when the unit-price editor
                             // actually received focus and the caller asked for it. It does this by
@@ -212,7 +212,7 @@ namespace MiteRio
 
                 wkDenkuCd = "";
                 {
-                    var withBlock1 = m_SpdInfo.Fld[(int)SpdFldIdx.DENKU_CD];
+                    var withBlock1 = m_SpdInfo.Fld[(int)fldId.DENKU_CD];
                     {
                         var withBlock2 = spd1_Main;
                         wkDenkuCd = SpdComm.GetCellValue_String(ref withBlock2, wkDan + withBlock1.Dan, withBlock1.Retu);
@@ -225,7 +225,7 @@ namespace MiteRio
                 // Otherwise a value left by the previous field would carry over.
                 switch (iFldIdx)
                 {
-                    case (int)SpdFldIdx.DENKU_NA:
+                    case (int)fldId.DENKU_NA:
                         {
                             if (wkCellLock)
                             {
@@ -235,7 +235,7 @@ namespace MiteRio
                         }
 
                     // 入荷場所区分
-                    case (int)SpdFldIdx.NYUSYO_KB_NA:
+                    case (int)fldId.NYUSYO_KB_NA:
                         {
                             if (wkCellLock)
                             {
@@ -245,7 +245,7 @@ namespace MiteRio
                         }
 
                     // 倉庫コード
-                    case (int)SpdFldIdx.NYUSYO_CD:
+                    case (int)fldId.NYUSYO_CD:
                         {
                             if (wkCellLock)
                             {
@@ -272,7 +272,7 @@ namespace MiteRio
                             break;
                         }
                     // 品名
-                    case (int)SpdFldIdx.SYOHIN_NA:
+                    case (int)fldId.SYOHIN_NA:
                         {
                             if (wkCellLock)
                             {
@@ -304,7 +304,7 @@ namespace MiteRio
                             break;
                         }
                     // 得意先名称
-                    case (int)SpdFldIdx.TOKUI_NA:
+                    case (int)fldId.TOKUI_NA:
                         {
                             if (wkCellLock)
                             {
@@ -328,14 +328,14 @@ namespace MiteRio
 
 
                     // 塗色
-                    case (int)SpdFldIdx.NURI_CD:
+                    case (int)fldId.NURI_CD:
                         {
                             if (wkCellLock)
                             {
                                 // The paint code gets an editor only when the field is both valid
                                 // and displayed. If either flag is false, the editor stays null
                                 // even when the cell is editable.
-                                if (m_SpdInfo.Fld[(int)SpdFldIdx.NURI_CD].IsYuko && m_SpdInfo.Fld[(int)SpdFldIdx.NURI_CD].IsDisp)
+                                if (m_SpdInfo.Fld[(int)fldId.NURI_CD].IsYuko && m_SpdInfo.Fld[(int)fldId.NURI_CD].IsDisp)
                                 {
 
                                     {
@@ -361,7 +361,7 @@ namespace MiteRio
                         }
 
                     // スムーズ納期
-                    case (int)SpdFldIdx.SMO_NOU_DT:
+                    case (int)fldId.SMO_NOU_DT:
                         {
                             if (wkCellLock)
                             {
@@ -370,7 +370,7 @@ namespace MiteRio
 
                             break;
                         }
-                    case (int)SpdFldIdx.SUR_KETA:
+                    case (int)fldId.SUR_KETA:
                         {
                             if (wkCellLock)
                             {
@@ -391,7 +391,7 @@ namespace MiteRio
                             break;
                         }
                     // 数量単位コード
-                    case (int)SpdFldIdx.URI_KETA:
+                    case (int)fldId.URI_KETA:
                         {
                             if (wkCellLock)
                             {
@@ -400,7 +400,7 @@ namespace MiteRio
 
                             break;
                         }
-                    case (int)SpdFldIdx.NYUSU_KETA_V1:
+                    case (int)fldId.NYUSU_KETA_V1:
                         {
                             if (wkCellLock)
                             {
@@ -420,7 +420,7 @@ namespace MiteRio
 
                             break;
                         }
-                    case (int)SpdFldIdx.JUPPI_XPITCH_KETA:
+                    case (int)fldId.JUPPI_XPITCH_KETA:
                         {
                             if (wkCellLock)
                             {
@@ -441,7 +441,7 @@ namespace MiteRio
                             break;
                         }
                     // 規格詳細コード
-                    case (int)SpdFldIdx.KIKAKU_CD:
+                    case (int)fldId.KIKAKU_CD:
                         {
                             if (wkCellLock)
                             {
@@ -464,7 +464,7 @@ namespace MiteRio
                         }
 
                     // 単価
-                    case (int)SpdFldIdx.TANKA:
+                    case (int)fldId.TANKA:
                         {
                             if (wkCellLock)
                             {
@@ -487,7 +487,7 @@ namespace MiteRio
                         }
 
                     // 金額
-                    case (int)SpdFldIdx.KINGAKU:
+                    case (int)fldId.KINGAKU:
                         {
                             if (wkCellLock)
                             {
@@ -512,7 +512,7 @@ namespace MiteRio
                             break;
                         }
                     // 予備欄
-                    case (int)SpdFldIdx.YOBI_NA_V1:
+                    case (int)fldId.YOBI_NA_V1:
                         {
                             if (wkCellLock)
                             {
@@ -534,7 +534,7 @@ namespace MiteRio
                             break;
                         }
                     // 伝票コード
-                    case (int)SpdFldIdx.DENPYO_CD:
+                    case (int)fldId.DENPYO_CD:
                         {
                             if (wkCellLock)
                             {
@@ -557,7 +557,7 @@ namespace MiteRio
                             break;
                         }
                     // 品種
-                    case (int)SpdFldIdx.HINSYU_NA:
+                    case (int)fldId.HINSYU_NA:
                         {
                             if (wkCellLock)
                             {
@@ -566,10 +566,10 @@ namespace MiteRio
                             break;
                         }
                     // 原反注文数
-                    case (int)SpdFldIdx.GENTAN_CHU_SU:
-                    case (int)SpdFldIdx.GENPIN_CHU_SU:
-                    case (int)SpdFldIdx.GENPIN_CHU_SU_V1:
-                    case (int)SpdFldIdx.GENPIN_CHU_SU_V2:
+                    case (int)fldId.GENTAN_CHU_SU:
+                    case (int)fldId.GENPIN_CHU_SU:
+                    case (int)fldId.GENPIN_CHU_SU_V1:
+                    case (int)fldId.GENPIN_CHU_SU_V2:
                         {
                             if (wkCellLock)
                             {
@@ -600,14 +600,14 @@ namespace MiteRio
                     // 片耳重量
                     // 両耳幅
                     // 両耳本数
-                    case (int)SpdFldIdx.TANHIN_SU:
-                    case (int)SpdFldIdx.TANBOU_SU:
-                    case (int)SpdFldIdx.KAMIMI_W:
-                    case (int)SpdFldIdx.KAMIMI_SU:
-                    case (int)SpdFldIdx.KATAM_CHU_SU:
-                    case (int)SpdFldIdx.KATAM_JU:
-                    case (int)SpdFldIdx.RYOSMI_W:
-                    case (int)SpdFldIdx.RYOSMI_SU:
+                    case (int)fldId.TANHIN_SU:
+                    case (int)fldId.TANBOU_SU:
+                    case (int)fldId.KAMIMI_W:
+                    case (int)fldId.KAMIMI_SU:
+                    case (int)fldId.KATAM_CHU_SU:
+                    case (int)fldId.KATAM_JU:
+                    case (int)fldId.RYOSMI_W:
+                    case (int)fldId.RYOSMI_SU:
                         {
                             if (wkCellLock)
                             {
@@ -631,7 +631,7 @@ namespace MiteRio
                         }
 
                     // 重量
-                    case (int)SpdFldIdx.JYURYO:
+                    case (int)fldId.JYURYO:
                         {
                             if (wkCellLock)
                             {
@@ -652,7 +652,7 @@ namespace MiteRio
                             break;
                         }
 
-                    case (int)SpdFldIdx.KAZEI_NA: // 課税区分
+                    case (int)fldId.KAZEI_NA: // 課税区分
                         {
                             if (wkCellLock)
                             {
@@ -741,7 +741,7 @@ namespace MiteRio
 
                 wkDenkuCd = "";
                 {
-                    var withBlock = m_SpdInfo.Fld[(int)SpdFldIdx.DENKU_CD];
+                    var withBlock = m_SpdInfo.Fld[(int)fldId.DENKU_CD];
                     {
                         var withBlock1 = spd1_Main;
                         // This uses iDanIdx, the record offset from GetSpdFldIdx. SetEditor
@@ -786,19 +786,19 @@ namespace MiteRio
                             switch (Conversions.ToInteger(iFldIdx))
                             {
                                 // 数量
-                                case (int)SpdFldIdx.GENTAN_CHU_SU:
-                                case (int)SpdFldIdx.TANHIN_SU:
-                                case (int)SpdFldIdx.TANBOU_SU:
-                                case (int)SpdFldIdx.GENPIN_CHU_SU:
-                                case (int)SpdFldIdx.KAMIMI_W:
-                                case (int)SpdFldIdx.KAMIMI_SU:
-                                case (int)SpdFldIdx.GENPIN_CHU_SU_V1:
-                                case (int)SpdFldIdx.KATAM_CHU_SU:
-                                case (int)SpdFldIdx.KATAM_JU:
-                                case (int)SpdFldIdx.GENPIN_CHU_SU_V2:
-                                case (int)SpdFldIdx.RYOSMI_W:
-                                case (int)SpdFldIdx.RYOSMI_SU:
-                                case (int)SpdFldIdx.JYURYO:
+                                case (int)fldId.GENTAN_CHU_SU:
+                                case (int)fldId.TANHIN_SU:
+                                case (int)fldId.TANBOU_SU:
+                                case (int)fldId.GENPIN_CHU_SU:
+                                case (int)fldId.KAMIMI_W:
+                                case (int)fldId.KAMIMI_SU:
+                                case (int)fldId.GENPIN_CHU_SU_V1:
+                                case (int)fldId.KATAM_CHU_SU:
+                                case (int)fldId.KATAM_JU:
+                                case (int)fldId.GENPIN_CHU_SU_V2:
+                                case (int)fldId.RYOSMI_W:
+                                case (int)fldId.RYOSMI_SU:
+                                case (int)fldId.JYURYO:
                                     {
                                         // Quantity fields are forced to positive-only input when
                                         // the stored value is zero or more. A negative stored
@@ -811,9 +811,9 @@ namespace MiteRio
                                         break;
                                     }
 
-                                case (int)SpdFldIdx.SUR_KETA:
-                                case (int)SpdFldIdx.NYUSU_KETA_V1:
-                                case (int)SpdFldIdx.JUPPI_XPITCH_KETA:
+                                case (int)fldId.SUR_KETA:
+                                case (int)fldId.NYUSU_KETA_V1:
+                                case (int)fldId.JUPPI_XPITCH_KETA:
                                     {
                                         // When the record's quantity sign is -1, a value of zero
                                         // or less locks input to negative. Any positive value, or
@@ -831,7 +831,7 @@ namespace MiteRio
                                     }
 
                                 // 単価
-                                case (int)SpdFldIdx.TANKA:
+                                case (int)fldId.TANKA:
                                     {
                                         if (m_DenkuHtu[i].TANKA_FUGO == -1 & wkVal <= 0)
                                         {
@@ -846,7 +846,7 @@ namespace MiteRio
                                     }
 
                                 // 金額
-                                case (int)SpdFldIdx.KINGAKU:
+                                case (int)fldId.KINGAKU:
                                     {
                                         // The amount sign is the product of the quantity and
                                         // unit-price signs. For example, -1 × 1 = -1 means
@@ -908,7 +908,7 @@ namespace MiteRio
                             switch (Conversions.ToInteger(iFldIdx))
                             {
                                 // 伝区 - コードを ITEMSのINDEX#に変換
-                                case (int)SpdFldIdx.DENKU_NA:
+                                case (int)fldId.DENKU_NA:
                                     {
                                         iVal = i;
                                         {
@@ -921,10 +921,10 @@ namespace MiteRio
                                     }
 
                                 // 入荷場所区分
-                                case (int)SpdFldIdx.NYUSYO_KB_NA:
+                                case (int)fldId.NYUSYO_KB_NA:
                                     {
                                         {
-                                            var withBlock9 = m_SpdInfo.Fld[(int)SpdFldIdx.NYUSYO_KB];
+                                            var withBlock9 = m_SpdInfo.Fld[(int)fldId.NYUSYO_KB];
                                             {
                                                 var withBlock10 = spd1_Main;
                                                 iVal = SpdComm.GetCellValue_Integer(ref withBlock10, iDanIdx + withBlock9.Dan, withBlock9.Retu);
@@ -944,7 +944,7 @@ namespace MiteRio
                                     }
 
                                 // 数量単位コード
-                                case (int)SpdFldIdx.URI_KETA:
+                                case (int)fldId.URI_KETA:
                                     {
                                         {
                                             var withBlock12 = (Ctl_GcColorCombo)m_curEditor;
@@ -959,10 +959,10 @@ namespace MiteRio
                                     }
 
                                 // 品種
-                                case (int)SpdFldIdx.HINSYU_NA:
+                                case (int)fldId.HINSYU_NA:
                                     {
                                         {
-                                            var withBlock14 = m_SpdInfo.Fld[(int)SpdFldIdx.HINSYU_CD];
+                                            var withBlock14 = m_SpdInfo.Fld[(int)fldId.HINSYU_CD];
                                             {
                                                 var withBlock15 = spd1_Main;
                                                 strValue = SpdComm.GetCellValue_String(ref withBlock15, iDanIdx + withBlock14.Dan, withBlock14.Retu);
@@ -981,10 +981,10 @@ namespace MiteRio
                                     }
 
                                 // 課税区分
-                                case (int)SpdFldIdx.KAZEI_NA:
+                                case (int)fldId.KAZEI_NA:
                                     {
                                         {
-                                            var withBlock17 = m_SpdInfo.Fld[(int)SpdFldIdx.KAZEI_CD];
+                                            var withBlock17 = m_SpdInfo.Fld[(int)fldId.KAZEI_CD];
                                             {
                                                 var withBlock18 = spd1_Main;
                                                 wkKazeiCd = SpdComm.GetCellValue_String(ref withBlock18, iDanIdx + withBlock17.Dan, withBlock17.Retu);

@@ -52,7 +52,7 @@ namespace MiteRio
                         strErrMsg = "カレントセルに該当するスプレッド項目Idxがありません。(CellUpdateFromEditor関数)\r\nm_curEditor.Tag = " + Conversions.ToString(m_curEditor.Tag);
                         return e.Handled;
                     }
-                    else if (intSpdFldIdx == (int)EnmSpdFld.SYOHIN_CD)
+                    else if (intSpdFldIdx == (int)fldId.SYOHIN_CD)
                     {
                         // While the product code editor's dropdown is open, Up and Down leave with
                         // e.Handled still false, so the dropdown moves through its own list and
@@ -643,64 +643,64 @@ namespace MiteRio
 
                         switch (intSpdFldIdx)
                         {
-                            case (int)EnmSpdFld.DelCheck:
+                            case (int)fldId.DelCheck:
                                 {
                                     lblSetumei.Text = "【行削除】この行を削除する場合はチェックをつけて下さい";
                                     break;
                                 }
 
-                            case (int)EnmSpdFld.DEN_KBN:
+                            case (int)fldId.DEN_KBN:
                                 {
                                     lblSetumei.Text = "【伝区】リストから選択して下さい";
                                     break;
                                 }
 
-                            case (int)EnmSpdFld.NYUKA_KBN:
+                            case (int)fldId.NYUKA_KBN:
                                 {
                                     lblSetumei.Text = "【入荷区分】発注数に対する仕入数の割合を、未納/一部/完納 として表示されます";
                                     break;
                                 }
 
-                            case (int)EnmSpdFld.SYOHIN_CD:
+                            case (int)fldId.SYOHIN_CD:
                                 {
                                     lblSetumei.Text = "【商品コード】摘要以外の伝区で必須入力です。入力することで他の項目を入力できるようになります";
                                     break;
                                 }
 
-                            case (int)EnmSpdFld.SUNPO_D1:
-                            case (int)EnmSpdFld.SUNPO_D2:
-                            case (int)EnmSpdFld.SUNPO_D3:
+                            case (int)fldId.SUNPO_D1:
+                            case (int)fldId.SUNPO_D2:
+                            case (int)fldId.SUNPO_D3:
                                 {
                                     lblSetumei.Text = "【寸法】寸法を入力します";
                                     break;
                                 }
 
-                            case (int)EnmSpdFld.SUNPO_L:
+                            case (int)fldId.SUNPO_L:
                                 {
                                     lblSetumei.Text = "【長さ】長さを入力します";
                                     break;
                                 }
 
-                            case (int)EnmSpdFld.KOUTAI_P1:
-                            case (int)EnmSpdFld.KOUTAI_M1:
-                            case (int)EnmSpdFld.KOUTAI_P2:
-                            case (int)EnmSpdFld.KOUTAI_M2:
-                            case (int)EnmSpdFld.KOUTAI_P3:
-                            case (int)EnmSpdFld.KOUTAI_M3:
-                            case (int)EnmSpdFld.KOUTAI_LP:
-                            case (int)EnmSpdFld.KOUTAI_LM:
+                            case (int)fldId.KOUTAI_P1:
+                            case (int)fldId.KOUTAI_M1:
+                            case (int)fldId.KOUTAI_P2:
+                            case (int)fldId.KOUTAI_M2:
+                            case (int)fldId.KOUTAI_P3:
+                            case (int)fldId.KOUTAI_M3:
+                            case (int)fldId.KOUTAI_LP:
+                            case (int)fldId.KOUTAI_LM:
                                 {
                                     lblSetumei.Text = "【公差】公差を入力します";
                                     break;
                                 }
 
-                            case (int)EnmSpdFld.SYOHIN_NM:
+                            case (int)fldId.SYOHIN_NM:
                                 {
                                     lblSetumei.Text = "【品名】商品コード入力時にマスタの品名１が自動設定されます";
                                     break;
                                 }
 
-                            case (int)EnmSpdFld.KIKAKU_CD:
+                            case (int)fldId.KIKAKU_CD:
                                 {
                                     // The column title comes from gstrKIKAKU_TITLE, so the help
                                     // text follows whatever heading is configured.
@@ -708,7 +708,7 @@ namespace MiteRio
                                     break;
                                 }
 
-                            case (int)EnmSpdFld.SOUKO_CD:
+                            case (int)fldId.SOUKO_CD:
                                 {
                                     // When warehouses are not in use, the help line is left empty
                                     // for this column.
@@ -722,7 +722,7 @@ namespace MiteRio
                                     break;
                                 }
 
-                            case (int)EnmSpdFld.NOUKI_YMD:
+                            case (int)fldId.NOUKI_YMD:
                                 {
                                     // When per-line delivery dates are turned off, the help line
                                     // is left empty for this column.
@@ -736,91 +736,91 @@ namespace MiteRio
                                     break;
                                 }
 
-                            case (int)EnmSpdFld.INSU:
+                            case (int)fldId.INSU:
                                 {
                                     lblSetumei.Text = "【員数】入力すると金額が自動的に再計算されます。在庫数量の増減に関与します";
                                     break;
                                 }
 
-                            case (int)EnmSpdFld.INSU_UNIT:
+                            case (int)fldId.INSU_UNIT:
                                 {
                                     lblSetumei.Text = "【員数単位】商品コード入力時にマスタの単位が自動設定されます";
                                     break;
                                 }
 
-                            case (int)EnmSpdFld.JYURYO:
+                            case (int)fldId.JYURYO:
                                 {
                                     lblSetumei.Text = "【重量】在庫重量の増減に関与します";
                                     break;
                                 }
 
-                            case (int)EnmSpdFld.NOBE_LENG:
+                            case (int)fldId.NOBE_LENG:
                                 {
                                     lblSetumei.Text = "【延べ長さ】在庫長さの増減に関与します";
                                     break;
                                 }
 
-                            case (int)EnmSpdFld.SURYO:
+                            case (int)fldId.SURYO:
                                 {
                                     lblSetumei.Text = "【発注数量】原価単価区分がPなら員数、Kなら重量が自動設定されます";
                                     break;
                                 }
 
-                            case (int)EnmSpdFld.KAKAKU_KBN:
+                            case (int)fldId.KAKAKU_KBN:
                                 {
                                     lblSetumei.Text = "【原価単価区分】P=員数×単価、K=重量×単価、のいずれかを指定できます。この指定に応じて発注金額が自動計算されます";
                                     break;
                                 }
 
-                            case (int)EnmSpdFld.TANKA:
+                            case (int)fldId.TANKA:
                                 {
                                     lblSetumei.Text = "【発注単価】商品コード入力時に運用設定や仕入先の単価種類などに応じて自動設定されます。F3=仕入単価履歴画面、F4(Space)=仕入単価計算画面";
                                     break;
                                 }
 
-                            case (int)EnmSpdFld.KINGAKU:
+                            case (int)fldId.KINGAKU:
                                 {
                                     lblSetumei.Text = "【発注金額】自動的に計算されますので基本的には入力不要です";
                                     break;
                                 }
 
-                            case (int)EnmSpdFld.MEMO:
+                            case (int)fldId.MEMO:
                                 {
                                     lblSetumei.Text = "【備考】この明細に関するコメント等を入力します";
                                     break;
                                 }
 
-                            case (int)EnmSpdFld.GENKA_JYUNO:
+                            case (int)fldId.GENKA_JYUNO:
                                 {
                                     lblSetumei.Text = "【(明細)受注No＆受注行No】特定の受注に原価引当したい場合のみ入力します。F4(space)=受注明細検索画面";
                                     break;
                                 }
 
-                            case (int)EnmSpdFld.CHK_MARK:
+                            case (int)fldId.CHK_MARK:
                                 {
                                     lblSetumei.Text = "【チェックマーク】付箋代わりとして利用します";
                                     break;
                                 }
 
-                            case (int)EnmSpdFld.CHOKU_KBN:
+                            case (int)fldId.CHOKU_KBN:
                                 {
                                     lblSetumei.Text = "【直送区分】直送の場合はチェックをつけてください";
                                     break;
                                 }
 
-                            case (int)EnmSpdFld.SYOHIN_KIND:
+                            case (int)fldId.SYOHIN_KIND:
                                 {
                                     lblSetumei.Text = "【商品種別】商品コード入力時にマスタの商品種別が自動設定されます";
                                     break;
                                 }
 
-                            case (int)EnmSpdFld.KEISN_JYURYO:
+                            case (int)fldId.KEISN_JYURYO:
                                 {
                                     lblSetumei.Text = "【単位重量】寸法を入力すると自動計算されます";
                                     break;
                                 }
 
-                            case (int)EnmSpdFld.ZEI_KBN:
+                            case (int)fldId.ZEI_KBN:
                                 {
                                     lblSetumei.Text = "【課税区分】商品コード入力時にマスタの売上用課税区分が自動設定されます";
                                     break;
@@ -949,7 +949,7 @@ namespace MiteRio
                     {
                         // When the chosen control is missing or disabled, focus moves to the next
                         // control from pnlKey.
-                        Com09.SetFocusToNextControl(this, pnlKey);
+                        Com09.SetFocusToNextControl(this, pnlKey, true, true, true);
                     }
                     nextFocusObj = null;
                 }
@@ -1053,7 +1053,7 @@ namespace MiteRio
                     }
                     else
                     {
-                        Com09.SetFocusToNextControl(this, pnlKey);
+                        Com09.SetFocusToNextControl(this, pnlKey, true, true, true);
                     }
                     nextFocusObj = null;
                 }

@@ -322,10 +322,10 @@ namespace MiteRio
                                 case "012":
                                 case "022":
                                     {
-                                        if (m_Target.KAKOU_FL == FKDef.genmKakouFl.Null)
+                                        if (m_Target.KAKOU_FL == FKDef.genmKakouFl.Sir)
                                         {
                                             // 加工なし
-                                            if (m_HtuNew.Bd[BdIdx].CHOKUSO_FL == FKDef.genmChokusoFl.Off)
+                                            if (m_HtuNew.Bd[BdIdx].CHOKUSO_FL == 0)
                                             {
                                                 PO_ErrRow = Spd1LngRow + m_SpdInfo.Fld[21].Dan;
                                                 PO_ErrCol = m_SpdInfo.Fld[21].Retu;
@@ -336,7 +336,7 @@ namespace MiteRio
                                         else
                                         {
                                             // 加工あり
-                                            if (m_HtuNew.Bd[BdIdx].Hin_LOT_FL == FKDef.genmLotFl.Normal && m_HtuNew.Bd[BdIdx].CHOKUSO_FL == FKDef.genmChokusoFl.Off)
+                                            if (m_HtuNew.Bd[BdIdx].Hin_LOT_FL == FKDef.genmLotFl.Normal && m_HtuNew.Bd[BdIdx].CHOKUSO_FL == 0)
                                             {
                                                 PO_ErrRow = Spd1LngRow + m_SpdInfo.Fld[21].Dan;
                                                 PO_ErrCol = m_SpdInfo.Fld[21].Retu;
@@ -350,7 +350,7 @@ namespace MiteRio
                             }
                         }
 
-                        if (FK01.gunyUSE_SOUKO == FKDef.genmKyokaKbn.Ari && Operators.CompareString(Strings.Trim(m_HtuNew.Bd[BdIdx].SOUKO_CD), "", false) != 0 && FK01.gunyCHECK_ZAIKO != FKDef.genmCheck3Type.Null)
+                        if (FK01.gunyUSE_SOUKO == FKDef.genmKyokaKbn.Ari && Operators.CompareString(Strings.Trim(m_HtuNew.Bd[BdIdx].SOUKO_CD), "", false) != 0 && FK01.gunyCHECK_ZAIKO != FKDef.genmCheck3Type.Nasi)
                         {
                             switch (Strings.Trim(m_HtuNew.Bd[BdIdx].DENKU_CD))
                             {

@@ -38,43 +38,43 @@ namespace MiteRio
                 // written back to spd1_Main after each call. This pattern repeats for every read
                 // and write below.
                 sheet = this.spd1_Main;
-                LW_DenKbn = SpdComm.GetCellValue_String(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)FKDef.emFK08Main1.DENKU_CD].Dan, m_SpdInfo.Fld[(int)FKDef.emFK08Main1.DENKU_CD].Retu);
+                LW_DenKbn = SpdComm.GetCellValue_String(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.DENKU_CD].Dan, m_SpdInfo.Fld[(int)fldId.DENKU_CD].Retu);
                 this.spd1_Main = sheet;
 
                 sheet = this.spd1_Main;
-                LW_ShohinCd = SpdComm.GetCellValue_String(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)FKDef.emFK08Main1.SHOHIN_CD].Dan, m_SpdInfo.Fld[(int)FKDef.emFK08Main1.SHOHIN_CD].Retu);
+                LW_ShohinCd = SpdComm.GetCellValue_String(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.SHOHIN_CD].Dan, m_SpdInfo.Fld[(int)fldId.SHOHIN_CD].Retu);
                 this.spd1_Main = sheet;
 
                 sheet = this.spd1_Main;
-                LW_KOSU = SpdComm.GetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)FKDef.emFK08Main1.KOSU].Dan, m_SpdInfo.Fld[(int)FKDef.emFK08Main1.KOSU].Retu);
+                LW_KOSU = SpdComm.GetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.KOSU].Dan, m_SpdInfo.Fld[(int)fldId.KOSU].Retu);
                 this.spd1_Main = sheet;
 
                 sheet = this.spd1_Main;
-                LW_JURYO = SpdComm.GetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)FKDef.emFK08Main1.JURYO].Dan, m_SpdInfo.Fld[(int)FKDef.emFK08Main1.JURYO].Retu);
+                LW_JURYO = SpdComm.GetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.JURYO].Dan, m_SpdInfo.Fld[(int)fldId.JURYO].Retu);
                 this.spd1_Main = sheet;
 
                 sheet = this.spd1_Main;
-                LW_TnkKbn = SpdComm.GetCellValue_String(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)FKDef.emFK08Main1.TNK_KBN].Dan, m_SpdInfo.Fld[(int)FKDef.emFK08Main1.TNK_KBN].Retu);
+                LW_TnkKbn = SpdComm.GetCellValue_String(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.TNK_KBN].Dan, m_SpdInfo.Fld[(int)fldId.TNK_KBN].Retu);
                 this.spd1_Main = sheet;
 
                 sheet = this.spd1_Main;
-                LW_SIRTNK_P = SpdComm.GetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)FKDef.emFK08Main1.SIR_TNK_P].Dan, m_SpdInfo.Fld[(int)FKDef.emFK08Main1.SIR_TNK_P].Retu);
+                LW_SIRTNK_P = SpdComm.GetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.SIR_TNK_P].Dan, m_SpdInfo.Fld[(int)fldId.SIR_TNK_P].Retu);
                 this.spd1_Main = sheet;
 
                 sheet = this.spd1_Main;
-                LW_JURKEIFL = (FKDef.genmJurKeiFl)SpdComm.GetCellValue_Integer(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)FKDef.emFK08Main1.JUR_KEI_FL].Dan, m_SpdInfo.Fld[(int)FKDef.emFK08Main1.JUR_KEI_FL].Retu);
+                LW_JURKEIFL = (FKDef.genmJurKeiFl)SpdComm.GetCellValue_Integer(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.JUR_KEI_FL].Dan, m_SpdInfo.Fld[(int)fldId.JUR_KEI_FL].Retu);
                 this.spd1_Main = sheet;
 
                 sheet = this.spd1_Main;
-                LW_IRISU = SpdComm.GetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)FKDef.emFK08Main1.IRISU].Dan, m_SpdInfo.Fld[(int)FKDef.emFK08Main1.IRISU].Retu);
+                LW_IRISU = SpdComm.GetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.IRISU].Dan, m_SpdInfo.Fld[(int)fldId.IRISU].Retu);
                 this.spd1_Main = sheet;
 
                 sheet = this.spd1_Main;
-                LW_NOUHINT = SpdComm.GetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)FKDef.emFK08Main1.NOUHIN_T].Dan, m_SpdInfo.Fld[(int)FKDef.emFK08Main1.NOUHIN_T].Retu);
+                LW_NOUHINT = SpdComm.GetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.NOUHIN_T].Dan, m_SpdInfo.Fld[(int)fldId.NOUHIN_T].Retu);
                 this.spd1_Main = sheet;
 
                 sheet = this.spd1_Main;
-                LW_JURHSUFL = (FKDef.genmJurHsuFl)SpdComm.GetCellValue_Integer(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)FKDef.emFK08Main1.JUR_HSU_FL].Dan, m_SpdInfo.Fld[(int)FKDef.emFK08Main1.JUR_HSU_FL].Retu);
+                LW_JURHSUFL = (FKDef.genmJurHsuFl)SpdComm.GetCellValue_Integer(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.JUR_HSU_FL].Dan, m_SpdInfo.Fld[(int)fldId.JUR_HSU_FL].Retu);
                 this.spd1_Main = sheet;
 
                 // Length is derived from pack count and quantity only, so it is recomputed on
@@ -94,7 +94,7 @@ namespace MiteRio
                 LW_Changed = false;
                 // A local changed flag is used here because a change in length triggers no further
                 // recalculation.
-                SpdComm.SetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)FKDef.emFK08Main1.HTU_NAGASA].Dan, m_SpdInfo.Fld[(int)FKDef.emFK08Main1.HTU_NAGASA].Retu, LW_NAGASA, ref LW_Changed);
+                SpdComm.SetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.HTU_NAGASA].Dan, m_SpdInfo.Fld[(int)fldId.HTU_NAGASA].Retu, LW_NAGASA, ref LW_Changed);
                 this.spd1_Main = sheet;
 
                 if (LW_JURKEIFL != FKDef.genmJurKeiFl.NotNeed)
@@ -102,7 +102,7 @@ namespace MiteRio
                     sheet = this.spd1_Main;
                     // LW_RefreshFl is set only when the written weight differs from the cell. An
                     // unchanged weight therefore skips the weight cascade.
-                    SpdComm.SetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)FKDef.emFK08Main1.JURYO].Dan, m_SpdInfo.Fld[(int)FKDef.emFK08Main1.JURYO].Retu, LW_JURYO, ref LW_RefreshFl);
+                    SpdComm.SetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.JURYO].Dan, m_SpdInfo.Fld[(int)fldId.JURYO].Retu, LW_JURYO, ref LW_RefreshFl);
                     this.spd1_Main = sheet;
                     if (LW_RefreshFl)
                     {
@@ -127,12 +127,12 @@ namespace MiteRio
 
                 sheet = this.spd1_Main;
                 LW_Changed = false;
-                SpdComm.SetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)FKDef.emFK08Main1.JUR_SET].Dan, m_SpdInfo.Fld[(int)FKDef.emFK08Main1.JUR_SET].Retu, LW_SURYO, ref LW_Changed);
+                SpdComm.SetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.JUR_SET].Dan, m_SpdInfo.Fld[(int)fldId.JUR_SET].Retu, LW_SURYO, ref LW_Changed);
                 this.spd1_Main = sheet;
 
                 sheet = this.spd1_Main;
                 LW_Changed = false;
-                SpdComm.SetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)FKDef.emFK08Main1.KNG].Dan, m_SpdInfo.Fld[(int)FKDef.emFK08Main1.KNG].Retu, LW_KIN, ref LW_Changed);
+                SpdComm.SetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.KNG].Dan, m_SpdInfo.Fld[(int)fldId.KNG].Retu, LW_KIN, ref LW_Changed);
                 this.spd1_Main = sheet;
                 // Totals are not refreshed here, because the block below refreshes them once when
                 // PI_RefreshTotal is set.
@@ -184,27 +184,27 @@ namespace MiteRio
             try
             {
                 sheet = this.spd1_Main;
-                LW_DenKbn = SpdComm.GetCellValue_String(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)FKDef.emFK08Main1.DENKU_CD].Dan, m_SpdInfo.Fld[(int)FKDef.emFK08Main1.DENKU_CD].Retu);
+                LW_DenKbn = SpdComm.GetCellValue_String(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.DENKU_CD].Dan, m_SpdInfo.Fld[(int)fldId.DENKU_CD].Retu);
                 this.spd1_Main = sheet;
 
                 sheet = this.spd1_Main;
-                LW_ShohinCd = SpdComm.GetCellValue_String(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)FKDef.emFK08Main1.SHOHIN_CD].Dan, m_SpdInfo.Fld[(int)FKDef.emFK08Main1.SHOHIN_CD].Retu);
+                LW_ShohinCd = SpdComm.GetCellValue_String(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.SHOHIN_CD].Dan, m_SpdInfo.Fld[(int)fldId.SHOHIN_CD].Retu);
                 this.spd1_Main = sheet;
 
                 sheet = this.spd1_Main;
-                LW_KOSU = SpdComm.GetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)FKDef.emFK08Main1.KOSU].Dan, m_SpdInfo.Fld[(int)FKDef.emFK08Main1.KOSU].Retu);
+                LW_KOSU = SpdComm.GetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.KOSU].Dan, m_SpdInfo.Fld[(int)fldId.KOSU].Retu);
                 this.spd1_Main = sheet;
 
                 sheet = this.spd1_Main;
-                LW_JURYO = SpdComm.GetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)FKDef.emFK08Main1.JURYO].Dan, m_SpdInfo.Fld[(int)FKDef.emFK08Main1.JURYO].Retu);
+                LW_JURYO = SpdComm.GetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.JURYO].Dan, m_SpdInfo.Fld[(int)fldId.JURYO].Retu);
                 this.spd1_Main = sheet;
 
                 sheet = this.spd1_Main;
-                LW_TnkKbn = SpdComm.GetCellValue_String(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)FKDef.emFK08Main1.TNK_KBN].Dan, m_SpdInfo.Fld[(int)FKDef.emFK08Main1.TNK_KBN].Retu);
+                LW_TnkKbn = SpdComm.GetCellValue_String(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.TNK_KBN].Dan, m_SpdInfo.Fld[(int)fldId.TNK_KBN].Retu);
                 this.spd1_Main = sheet;
 
                 sheet = this.spd1_Main;
-                LW_SIRTNK_P = SpdComm.GetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)FKDef.emFK08Main1.SIR_TNK_P].Dan, m_SpdInfo.Fld[(int)FKDef.emFK08Main1.SIR_TNK_P].Retu);
+                LW_SIRTNK_P = SpdComm.GetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.SIR_TNK_P].Dan, m_SpdInfo.Fld[(int)fldId.SIR_TNK_P].Retu);
                 this.spd1_Main = sheet;
 
                 // Weight is taken as it stands in the cell and is not recalculated here.
@@ -223,12 +223,12 @@ namespace MiteRio
 
                 sheet = this.spd1_Main;
                 LW_Changed = false;
-                SpdComm.SetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)FKDef.emFK08Main1.JUR_SET].Dan, m_SpdInfo.Fld[(int)FKDef.emFK08Main1.JUR_SET].Retu, LW_SURYO, ref LW_Changed);
+                SpdComm.SetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.JUR_SET].Dan, m_SpdInfo.Fld[(int)fldId.JUR_SET].Retu, LW_SURYO, ref LW_Changed);
                 this.spd1_Main = sheet;
 
                 sheet = this.spd1_Main;
                 LW_Changed = false;
-                SpdComm.SetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)FKDef.emFK08Main1.KNG].Dan, m_SpdInfo.Fld[(int)FKDef.emFK08Main1.KNG].Retu, LW_KIN, ref LW_Changed);
+                SpdComm.SetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.KNG].Dan, m_SpdInfo.Fld[(int)fldId.KNG].Retu, LW_KIN, ref LW_Changed);
                 this.spd1_Main = sheet;
                 // Tax is always recalculated here, even if the amount did not change. Totals are
                 // refreshed only once, below.
@@ -278,34 +278,34 @@ namespace MiteRio
             try
             {
                 sheet = this.spd1_Main;
-                LW_DenKbn = SpdComm.GetCellValue_String(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)FKDef.emFK08Main1.DENKU_CD].Dan, m_SpdInfo.Fld[(int)FKDef.emFK08Main1.DENKU_CD].Retu);
+                LW_DenKbn = SpdComm.GetCellValue_String(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.DENKU_CD].Dan, m_SpdInfo.Fld[(int)fldId.DENKU_CD].Retu);
                 this.spd1_Main = sheet;
                 // The index is looked up before the price is fetched because the price sign below
                 // depends on the line's voucher type.
                 LW_DenIdx = FK07.FK07_GetDenkuIdx(ref m_DenkuHtu, LW_DenKbn);
 
                 sheet = this.spd1_Main;
-                LW_ShohinCd = SpdComm.GetCellValue_String(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)FKDef.emFK08Main1.SHOHIN_CD].Dan, m_SpdInfo.Fld[(int)FKDef.emFK08Main1.SHOHIN_CD].Retu);
+                LW_ShohinCd = SpdComm.GetCellValue_String(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.SHOHIN_CD].Dan, m_SpdInfo.Fld[(int)fldId.SHOHIN_CD].Retu);
                 this.spd1_Main = sheet;
 
                 sheet = this.spd1_Main;
-                LW_KOSU = SpdComm.GetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)FKDef.emFK08Main1.KOSU].Dan, m_SpdInfo.Fld[(int)FKDef.emFK08Main1.KOSU].Retu);
+                LW_KOSU = SpdComm.GetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.KOSU].Dan, m_SpdInfo.Fld[(int)fldId.KOSU].Retu);
                 this.spd1_Main = sheet;
 
                 sheet = this.spd1_Main;
-                LW_JURYO = SpdComm.GetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)FKDef.emFK08Main1.JURYO].Dan, m_SpdInfo.Fld[(int)FKDef.emFK08Main1.JURYO].Retu);
+                LW_JURYO = SpdComm.GetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.JURYO].Dan, m_SpdInfo.Fld[(int)fldId.JURYO].Retu);
                 this.spd1_Main = sheet;
 
                 sheet = this.spd1_Main;
-                LW_TnkKbn = SpdComm.GetCellValue_String(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)FKDef.emFK08Main1.TNK_KBN].Dan, m_SpdInfo.Fld[(int)FKDef.emFK08Main1.TNK_KBN].Retu);
+                LW_TnkKbn = SpdComm.GetCellValue_String(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.TNK_KBN].Dan, m_SpdInfo.Fld[(int)fldId.TNK_KBN].Retu);
                 this.spd1_Main = sheet;
 
                 sheet = this.spd1_Main;
-                LW_SIRTNK_P = SpdComm.GetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)FKDef.emFK08Main1.SIR_TNK_P].Dan, m_SpdInfo.Fld[(int)FKDef.emFK08Main1.SIR_TNK_P].Retu);
+                LW_SIRTNK_P = SpdComm.GetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.SIR_TNK_P].Dan, m_SpdInfo.Fld[(int)fldId.SIR_TNK_P].Retu);
                 this.spd1_Main = sheet;
 
                 sheet = this.spd1_Main;
-                LW_ZEI_P = SpdComm.GetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)FKDef.emFK08Main1.ZEI_P].Dan, m_SpdInfo.Fld[(int)FKDef.emFK08Main1.ZEI_P].Retu);
+                LW_ZEI_P = SpdComm.GetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.ZEI_P].Dan, m_SpdInfo.Fld[(int)fldId.ZEI_P].Retu);
                 this.spd1_Main = sheet;
                 if (PI_GetTanka)
                 {
@@ -338,21 +338,21 @@ namespace MiteRio
 
                 sheet = this.spd1_Main;
                 LW_Changed = false;
-                SpdComm.SetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)FKDef.emFK08Main1.JUR_SET].Dan, m_SpdInfo.Fld[(int)FKDef.emFK08Main1.JUR_SET].Retu, LW_SURYO, ref LW_Changed);
+                SpdComm.SetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.JUR_SET].Dan, m_SpdInfo.Fld[(int)fldId.JUR_SET].Retu, LW_SURYO, ref LW_Changed);
                 this.spd1_Main = sheet;
 
                 sheet = this.spd1_Main;
                 LW_Changed = false;
                 // The price is written back whether or not it was looked up. A manually entered
                 // price is left unchanged by the write.
-                SpdComm.SetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)FKDef.emFK08Main1.SIR_TNK_P].Dan, m_SpdInfo.Fld[(int)FKDef.emFK08Main1.SIR_TNK_P].Retu, LW_SIRTNK_P, ref LW_Changed);
+                SpdComm.SetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.SIR_TNK_P].Dan, m_SpdInfo.Fld[(int)fldId.SIR_TNK_P].Retu, LW_SIRTNK_P, ref LW_Changed);
                 this.spd1_Main = sheet;
 
                 sheet = this.spd1_Main;
                 // Only a change in the amount sets LW_RefreshFl. The tax and total cascade runs
                 // only in that case, so an unchanged amount leaves the tax and totals as they
                 // were.
-                SpdComm.SetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)FKDef.emFK08Main1.KNG].Dan, m_SpdInfo.Fld[(int)FKDef.emFK08Main1.KNG].Retu, LW_KIN, ref LW_RefreshFl);
+                SpdComm.SetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.KNG].Dan, m_SpdInfo.Fld[(int)fldId.KNG].Retu, LW_KIN, ref LW_RefreshFl);
                 this.spd1_Main = sheet;
 
                 if (LW_RefreshFl)
@@ -396,19 +396,19 @@ namespace MiteRio
             try
             {
                 sheet = this.spd1_Main;
-                LW_KOSU = SpdComm.GetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)FKDef.emFK08Main1.KOSU].Dan, m_SpdInfo.Fld[(int)FKDef.emFK08Main1.KOSU].Retu);
+                LW_KOSU = SpdComm.GetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.KOSU].Dan, m_SpdInfo.Fld[(int)fldId.KOSU].Retu);
                 this.spd1_Main = sheet;
 
                 sheet = this.spd1_Main;
-                LW_JURYO = SpdComm.GetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)FKDef.emFK08Main1.JURYO].Dan, m_SpdInfo.Fld[(int)FKDef.emFK08Main1.JURYO].Retu);
+                LW_JURYO = SpdComm.GetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.JURYO].Dan, m_SpdInfo.Fld[(int)fldId.JURYO].Retu);
                 this.spd1_Main = sheet;
 
                 sheet = this.spd1_Main;
-                LW_TnkKbn = SpdComm.GetCellValue_String(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)FKDef.emFK08Main1.TNK_KBN].Dan, m_SpdInfo.Fld[(int)FKDef.emFK08Main1.TNK_KBN].Retu);
+                LW_TnkKbn = SpdComm.GetCellValue_String(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.TNK_KBN].Dan, m_SpdInfo.Fld[(int)fldId.TNK_KBN].Retu);
                 this.spd1_Main = sheet;
 
                 sheet = this.spd1_Main;
-                LW_SIRTNK_P = SpdComm.GetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)FKDef.emFK08Main1.SIR_TNK_P].Dan, m_SpdInfo.Fld[(int)FKDef.emFK08Main1.SIR_TNK_P].Retu);
+                LW_SIRTNK_P = SpdComm.GetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.SIR_TNK_P].Dan, m_SpdInfo.Fld[(int)fldId.SIR_TNK_P].Retu);
                 this.spd1_Main = sheet;
 
                 // The supplier's rounding rule for amounts is applied, so the same price can give
@@ -416,7 +416,7 @@ namespace MiteRio
                 this.AutoCalc_Kin(LW_TnkKbn, LW_KOSU, LW_JURYO, LW_SIRTNK_P, this.m_Sirsk.KNG_HSU_FL, ref LW_KIN);
 
                 sheet = this.spd1_Main;
-                SpdComm.SetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)FKDef.emFK08Main1.KNG].Dan, m_SpdInfo.Fld[(int)FKDef.emFK08Main1.KNG].Retu, LW_KIN, ref LW_RefreshFl);
+                SpdComm.SetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.KNG].Dan, m_SpdInfo.Fld[(int)fldId.KNG].Retu, LW_KIN, ref LW_RefreshFl);
                 this.spd1_Main = sheet;
 
                 // Tax and totals are recalculated only when the rounded amount actually changed. A
@@ -463,13 +463,13 @@ namespace MiteRio
             try
             {
                 sheet = this.spd1_Main;
-                LW_KIN = SpdComm.GetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)FKDef.emFK08Main1.KNG].Dan, m_SpdInfo.Fld[(int)FKDef.emFK08Main1.KNG].Retu);
+                LW_KIN = SpdComm.GetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.KNG].Dan, m_SpdInfo.Fld[(int)fldId.KNG].Retu);
                 this.spd1_Main = sheet;
 
                 sheet = this.spd1_Main;
                 // The rate is read as an integer, so any fraction in the cell is not carried into
                 // the tax calculation.
-                LW_ZEI_P = SpdComm.GetCellValue_Integer(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)FKDef.emFK08Main1.ZEI_P].Dan, m_SpdInfo.Fld[(int)FKDef.emFK08Main1.ZEI_P].Retu);
+                LW_ZEI_P = SpdComm.GetCellValue_Integer(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.ZEI_P].Dan, m_SpdInfo.Fld[(int)fldId.ZEI_P].Retu);
                 this.spd1_Main = sheet;
 
                 // Both outputs start at zero and are filled by the calculation. Whether the total
@@ -478,12 +478,12 @@ namespace MiteRio
 
                 sheet = this.spd1_Main;
                 LW_Changed = false;
-                SpdComm.SetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)FKDef.emFK08Main1.GOKEI].Dan, m_SpdInfo.Fld[(int)FKDef.emFK08Main1.GOKEI].Retu, LW_GOKEI, ref LW_Changed);
+                SpdComm.SetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.GOKEI].Dan, m_SpdInfo.Fld[(int)fldId.GOKEI].Retu, LW_GOKEI, ref LW_Changed);
                 this.spd1_Main = sheet;
 
                 sheet = this.spd1_Main;
                 LW_Changed = false;
-                SpdComm.SetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)FKDef.emFK08Main1.ZEI_KIN].Dan, m_SpdInfo.Fld[(int)FKDef.emFK08Main1.ZEI_KIN].Retu, LW_ZEI_KIN, ref LW_Changed);
+                SpdComm.SetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.ZEI_KIN].Dan, m_SpdInfo.Fld[(int)fldId.ZEI_KIN].Retu, LW_ZEI_KIN, ref LW_Changed);
                 this.spd1_Main = sheet;
 
                 // Callers inside a cascade pass false here so that the order totals are refreshed
@@ -530,7 +530,7 @@ namespace MiteRio
                 sheet = this.spd1_Main;
                 // The code is trimmed because padded cell text would not match the category
                 // lookup.
-                LW_ZeiCd = Strings.Trim(SpdComm.GetCellValue_String(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)FKDef.emFK08Main1.ZEI_KBN_CD].Dan, m_SpdInfo.Fld[(int)FKDef.emFK08Main1.ZEI_KBN_CD].Retu));
+                LW_ZeiCd = Strings.Trim(SpdComm.GetCellValue_String(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.ZEI_KBN_CD].Dan, m_SpdInfo.Fld[(int)fldId.ZEI_KBN_CD].Retu));
                 this.spd1_Main = sheet;
 
                 // The rate depends on the base date, so the same category can give different rates
@@ -540,7 +540,7 @@ namespace MiteRio
                 sheet = this.spd1_Main;
                 // The rate cell is compared as a decimal. The tax recalculation below runs only if
                 // the rate actually changed.
-                SpdComm.SetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)FKDef.emFK08Main1.ZEI_P].Dan, m_SpdInfo.Fld[(int)FKDef.emFK08Main1.ZEI_P].Retu, new decimal(LW_ZEI_P), ref LW_RefreshFl);
+                SpdComm.SetCellValue_Decimal(ref sheet, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.ZEI_P].Dan, m_SpdInfo.Fld[(int)fldId.ZEI_P].Retu, new decimal(LW_ZEI_P), ref LW_RefreshFl);
                 this.spd1_Main = sheet;
 
                 if (LW_RefreshFl)

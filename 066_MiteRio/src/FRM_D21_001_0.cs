@@ -112,7 +112,7 @@ namespace MiteRio
                 argHtuNew1.GENKAKE_FL = m_Sirsk.GENKAKE_FL;
                 argHtuNew1.TAX_PROC_FL = m_Sirsk.TAX_PROC_FL;
 
-                if (m_Sirsk.KAKOU_PRN_FL != FKDef.genmKakouPrn.Kakou)
+                if (m_Sirsk.KAKOU_PRN_FL != FKDef.genmKakouPrnFl.Common)
                 {
                     m_Target.KAKOU_FL = FKDef.genmKakouFl.Sir;
                 }
@@ -702,7 +702,7 @@ namespace MiteRio
                 ref var argHtuNew4 = ref m_Target;
                 argHtuNew4.TAX_PROC_FL = m_Sirsk.TAX_PROC_FL;
 
-                if (m_Sirsk.KAKOU_PRN_FL != FKDef.genmKakouPrn.Kakou)
+                if (m_Sirsk.KAKOU_PRN_FL != FKDef.genmKakouPrnFl.Common)
                 {
                     m_Target.KAKOU_FL = FKDef.genmKakouFl.Sir;
                 }

@@ -92,11 +92,12 @@ namespace MiteRio
 
             public void Initialize()
             {
-                DbKousin = false;
-                EditValue = false;
-                RowAdd = false;
-                RowDel = false;
-                RowMov = false;
+                // 初期状態はすべて許可。伝票の状態（入荷済み・削除など）に応じて ErrCheck_Edit_1 / SubModeEdit_2 が狭める
+                DbKousin = true;
+                EditValue = true;
+                RowAdd = true;
+                RowDel = true;
+                RowMov = true;
             }
         }
 

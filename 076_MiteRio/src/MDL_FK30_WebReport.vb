@@ -158,4 +158,25 @@ Public Module MDL_FK30_WebReport
         Return WRNotConnected(PO_ErrMsg)
     End Function
 
+    ''' <summary>
+    ''' 伝票の電子帳簿を更新する (D06/D21/D31 の登録・修正・削除の後)。PI_Upload True: アップロード、False: 公開済みを無効化。
+    ''' PO_Ret 1:アップロードした 2:無効にした 0:何もしなかった (接続できない時はメッセージを出して 0)
+    ''' </summary>
+    Public Sub SubWRUpdateDencho(ByVal PI_Data As gtypWRUploadData, ByVal PI_Upload As Boolean, ByRef PO_Ret As Integer)
+        Dim strMsg As String = ""
+        PO_Ret = 0
+        If ConnectToWebReportDB(strMsg) <> 0 OrElse
+           WRUploadProcess(PI_Data, If(PI_Upload, 0, 1), PI_Data.TorihikiskCd, strMsg, 0) <> 0 Then
+            MessageBox.Show(strMsg, "電子帳簿", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Exit Sub
+        End If
+        PO_Ret = If(PI_Upload, 1, 2)
+    End Sub
+
+    ''' <summary>帳簿に登録したファイルを PI_Dir へダウンロードして開く (D06/D31)。0:正常</summary>
+    Public Function DownloadWRChobo(ByVal PI_TKbn As String, ByVal PI_TorihikiskCd As String, ByVal PI_PgId As String,
+                                    ByVal PI_Ds As DataSet, ByVal PI_Dir As String, ByRef PO_ErrMsg As String) As Integer
+        Return WRNotConnected(PO_ErrMsg)
+    End Function
+
 End Module
