@@ -1894,6 +1894,11 @@ Public Module FKDef
         Nasi = 0
         Common = 1
     End Enum
+    ''' <summary>得意先決算区分 (D11_URI_HD.TOKSK_KESSAN_FL): 0 = 通常, 1 = 未決算 (named by D53 検収入力)</summary>
+    Public Enum genmTokskKessan
+        Normal = 0
+        Mikessan = 1
+    End Enum
     Public Enum genmKensyuSumiFl
         Mi = 0
         Sumi = 1

@@ -90,7 +90,7 @@ Partial Public Class FRM_D61_001
                     ' before the method returns.
                     GoTo Exit_Function
                 End If
-                If iFldIdx = Editor_Idx.Kmk_Code Then
+                If iFldIdx = fldId.HIN_CD Then
                     Select Case e.KeyCode
                         Case System.Windows.Forms.Keys.Up, _
                             System.Windows.Forms.Keys.Down
@@ -404,126 +404,126 @@ Exit_Function:
             Case Else
                 GetSpdFldIdx(m_SpdInfo, PI_Row, PI_Col, iFldIDX, 0)
                 Select Case iFldIDX
-                    Case Editor_Idx.Row_Sakujo
+                    Case fldId.DelChk
                         Me.lblSetumei.Text() = "【行削除】この行を削除する場合はチェックをつけて下さい"
 
-                    Case Editor_Idx.Kmk_Code
+                    Case fldId.HIN_CD
                         Me.lblSetumei.Text() = "【商品コード】必須入力です。入力することで他の項目を入力できるようになります"
 
-                    Case Editor_Idx.Kmk_Nm
+                    Case fldId.HIN_NM1
                         Me.lblSetumei.Text() = "【品名】商品コード入力時にマスタの品名１が自動設定されます"
 
-                    Case Editor_Idx.Sun_1, Editor_Idx.Sun_2, Editor_Idx.Sun_3
+                    Case fldId.Z_SUNPOU_1, fldId.Z_SUNPOU_2, fldId.Z_SUNPOU_3
                         Me.lblSetumei.Text() = "【材料行-寸法】材料寸法を入力します"
 
-                    Case Editor_Idx.Sun_1_K, Editor_Idx.Sun_2_K, Editor_Idx.Sun_3_K
+                    Case fldId.K_SUNPOU_1, fldId.K_SUNPOU_2, fldId.K_SUNPOU_3
                         Me.lblSetumei.Text() = "【構成行-寸法】構成寸法を入力します"
 
-                    Case Editor_Idx.Sun_1_NK, Editor_Idx.Sun_2_NK, Editor_Idx.Sun_3_NK
+                    Case fldId.N_SUNPOU_1, fldId.N_SUNPOU_2, fldId.N_SUNPOU_3
                         Me.lblSetumei.Text() = "【入庫行-寸法】入庫寸法を入力します"
 
-                    Case Editor_Idx.Sun_4
+                    Case fldId.Z_SUNPOU_4
                         Me.lblSetumei.Text() = "【材料行-長さ】長さを入力します"
 
-                    Case Editor_Idx.Sun_4_K
+                    Case fldId.K_SUNPOU_4
                         Me.lblSetumei.Text() = "【構成行-長さ】長さを入力します"
 
-                    Case Editor_Idx.Sun_4_NK
+                    Case fldId.N_SUNPOU_4
                         Me.lblSetumei.Text() = "【入庫行-長さ】長さを入力します"
 
-                    Case Editor_Idx.Kmk_KiKaku
+                    Case fldId.KIKAKU
                         ' The spec column title comes from FK01.gstrKIKAKU_TITLE, so this text
                         ' follows that setting.
                         Me.lblSetumei.Text() = "【" & FK01.gstrKIKAKU_TITLE & "】商品コード入力時にマスタの" & FK01.gstrKIKAKU_TITLE & "が自動設定されます"
 
-                    Case Editor_Idx.Souko_Cd
+                    Case fldId.Z_SOUKO_CD
                         Me.lblSetumei.Text() = "【材料行-倉庫】商品ｺｰﾄﾞ入力時に担当者が所属する事業所の倉庫が自動設定されます。F1=倉庫別在庫一覧、F4、Space=倉庫参照"
 
-                    Case Editor_Idx.Souko_Cd_K
+                    Case fldId.K_SOUKO_CD
                         Me.lblSetumei.Text() = "【構成行-倉庫】商品ｺｰﾄﾞ入力時に担当者が所属する事業所の倉庫が自動設定されます。F4、Space=倉庫参照"
 
-                    Case Editor_Idx.Souko_Cd_NK
+                    Case fldId.N_SOUKO_CD
                         Me.lblSetumei.Text() = "【入庫行-倉庫】端材などを在庫に戻す場合は入力してください。F4、Space=倉庫参照"
 
-                    Case Editor_Idx.Lot
+                    Case fldId.LOT_NO
                         Me.lblSetumei.Text() = "【LOTNo】ロット管理商品の場合に入力します。F4(Space)=ﾛｯﾄ別在庫一覧、F3=在庫数量0以下の過去履歴用ﾛｯﾄ別在庫一覧表を表示します"
 
-                    Case Editor_Idx.Su_Tani_Lot
+                    Case fldId.LOT_RENBAN
                         Me.lblSetumei.Text() = "【LOT連番】システムより自動設定されます"
 
-                    Case Editor_Idx.Su_Tani_Insu
+                    Case fldId.Z_INSU
                         Me.lblSetumei.Text() = "【材料行-員数】入力すると重量および金額が自動的に再計算されます。在庫数量が減少します"
 
-                    Case Editor_Idx.Su_Tani_Insu_K
+                    Case fldId.K_INSU
                         Me.lblSetumei.Text() = "【構成行-員数】入力すると重量および金額が自動的に再計算されます。在庫数量の増減はありません"
 
-                    Case Editor_Idx.Su_Tani_Insu_NK
+                    Case fldId.N_INSU
                         Me.lblSetumei.Text() = "【入庫行-員数】入力すると重量および金額が自動的に再計算されます。在庫数量が増加します"
 
-                    Case Editor_Idx.Su_Tani_Tani
+                    Case fldId.TANI_NM
                         Me.lblSetumei.Text() = "【単位】商品コード入力時にマスタの単位が自動設定されます"
 
-                    Case Editor_Idx.Su_Tani_Jur
+                    Case fldId.Z_JUR
                         Me.lblSetumei.Text() = "【材料行-重量】自動計算されます。在庫重量が減少します"
 
-                    Case Editor_Idx.Su_Tani_Jur_K
+                    Case fldId.K_JUR
                         Me.lblSetumei.Text() = "【構成行-重量】自動計算されます。在庫重量の増減はありません"
 
-                    Case Editor_Idx.Su_Tani_Jur_NK
+                    Case fldId.N_JUR
                         Me.lblSetumei.Text() = "【入庫行-重量】自動計算されます。在庫重量が増加します"
 
-                    Case Editor_Idx.Kin_Code
+                    Case fldId.Z_G_TANKA_KBN
                         Me.lblSetumei.Text() = "【材料行-原単価区分】P=員数×単価、K=重量×単価、のいずれかを指定できますこの指定に応じて金額が自動計算されます"
 
-                    Case Editor_Idx.Kin_Code_K
+                    Case fldId.K_G_TANKA_KBN
                         Me.lblSetumei.Text() = "【構成行-原単価区分】P=員数×単価、K=重量×単価、のいずれかを指定できますこの指定に応じて金額が自動計算されます"
 
-                    Case Editor_Idx.Kin_Code_NK
+                    Case fldId.N_G_TANKA_KBN
                         Me.lblSetumei.Text() = "【入庫行-原単価区分】P=員数×単価、K=重量×単価、のいずれかを指定できますこの指定に応じて金額が自動計算されます"
 
-                    Case Editor_Idx.Kin_Tanka
+                    Case fldId.Z_TANKA
                         Me.lblSetumei.Text() = "【材料行-単価】商品コード入力時にマスタの原価計算法に応じて自動設定されます"
 
-                    Case Editor_Idx.Kin_Tanka_K
+                    Case fldId.K_TANKA
                         Me.lblSetumei.Text() = "【構成行-単価】商品コード入力時にマスタの原価計算法に応じて自動設定されます"
 
-                    Case Editor_Idx.Kin_Tanka_NK
+                    Case fldId.N_TANKA
                         Me.lblSetumei.Text() = "【入庫行-単価】商品コード入力時にマスタの原価計算法に応じて自動設定されます"
 
-                    Case Editor_Idx.Kin_Kingaku
+                    Case fldId.Z_KIN
                         Me.lblSetumei.Text() = "【材料行-金額】自動的に計算されますので基本的には入力不要です"
 
-                    Case Editor_Idx.Kin_Kingaku_K
+                    Case fldId.K_KIN
                         Me.lblSetumei.Text() = "【構成行-金額】自動的に計算されますので基本的には入力不要です"
 
-                    Case Editor_Idx.Kin_Kingaku_NK
+                    Case fldId.N_KIN
                         Me.lblSetumei.Text() = "【入庫行-金額】自動的に計算されますので基本的には入力不要です"
 
-                    Case Editor_Idx.km_bi
+                    Case fldId.BIKOU
                         Me.lblSetumei.Text() = "【備考】この明細に関するコメント等を入力します"
 
-                    Case Editor_Idx.km_siresakiCD
+                    Case fldId.SIRSK_RM
                         Me.lblSetumei.Text() = "【仕入先】この明細の商品の仕入先を入力します"
 
-                    Case Editor_Idx.km_tsChkMark
+                    Case fldId.CHECK_MK
                         Me.lblSetumei.Text() = "【チェックマーク】付箋代わりとして利用します"
 
-                    Case Editor_Idx.Kmk_Syubetu
+                    Case fldId.HIN_SYU_RM
                         Me.lblSetumei.Text() = "【商品種別】商品コード入力時にマスタの商品種別が自動設定されます"
 
-                    Case Editor_Idx.Su_Tani_Jur_1
+                    Case fldId.Z_TANI_JUR
                         Me.lblSetumei.Text() = "【材料行-単位重量】寸法と長さから自動計算されます"
 
-                    Case Editor_Idx.Su_Tani_Jur_1_K
+                    Case fldId.K_TANI_JUR
                         Me.lblSetumei.Text() = "【構成行-単位重量】寸法と長さから自動計算されます"
 
-                    Case Editor_Idx.Su_Tani_Jur_1_NK
+                    Case fldId.N_TANI_JUR
                         Me.lblSetumei.Text() = "【入庫行-単位重量】寸法と長さから自動計算されます"
 
-                    Case Editor_Idx.Souko_CdNM, Editor_Idx.Souko_CdNM_K, Editor_Idx.Souko_CdNM_NK
+                    Case fldId.Z_SOUKO_RM, fldId.K_SOUKO_RM, fldId.N_SOUKO_RM
                         '説明なし
 
-                    Case Editor_Idx.Su_Tani_InsuKihon_K
+                    Case fldId.K_KOUSEI_INSU
                         Me.lblSetumei.Text() = "【構成員数】完成品の生産員数×構成員数で構成行の員数を自動計算します"
 
                 End Select

@@ -594,7 +594,7 @@ Partial Public Class FRM_D61_001
             '//既存の品名で登録する場合　これをセットしないと完了・休止などがコピーされてしまう
             With m_PrdNew
                 ' Keys, slip number, order link, lot, audit fields and counters are reset, and
-                ' CHECK_FL goes back to Kari. Saving the copy then cannot carry over the source
+                ' CHECK_FL goes back to 0 (仮付け). Saving the copy then cannot carry over the source
                 ' record's identity or its completion state.
                 .DATA_NO = 0
                 .DEN_NO = 0
@@ -603,7 +603,7 @@ Partial Public Class FRM_D61_001
                 .JMEI_SEQ = 0
                 .LOT_RENBAN = 0
                 .LOT_NO = ""
-                .CHECK_FL = FKDef.genmKanryou.Kari      '//仮付け
+                .CHECK_FL = 0      '//仮付け
                 .KanseihinLotCnt = 0
                 .TRK_YMD = ""      '//登録年月日
                 .MNT_YMD = ""      '//メンテ年月日

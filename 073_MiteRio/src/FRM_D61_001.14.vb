@@ -94,7 +94,7 @@ Partial Public Class FRM_D61_001
             dt.Columns.Add("New_JUR", System.Type.GetType("System.Decimal"))           '重量
 
             Select Case m_Mode
-                Case MyMode.MODE_EDIT, MyMode.MODE_DEL
+                Case MyMode.Edit_2, MyMode.Delete_2
                     '過去データの在庫計算
 
                     Dim wCnt As Integer
@@ -176,7 +176,7 @@ Partial Public Class FRM_D61_001
             ' Only ADD and EDIT reach the grouping. In DEL mode the function still returns 0, but
             ' PO_dt stays Nothing. In ADD mode only screen rows feed dt.
             Select Case m_Mode
-                Case MyMode.MODE_ADD, MyMode.MODE_EDIT
+                Case MyMode.Add_2, MyMode.Edit_2
                     '過年度追加は理論入力すべきだし、だれも過年度生産データ入力したことが無いだろうので考慮の必要なし。
 
                     '当月データの加減算
@@ -294,7 +294,7 @@ Partial Public Class FRM_D61_001
                                     dr("New_JUR") = Target_Old_Jur * -1
 
                                     '新規は連番名称を入力後にdtに追加する。
-                                    If m_Target.PRD_STATE <> genmPrdState.Add_New Then
+                                    If m_Mode <> MyMode.Add_2 Then
                                         dt.Rows.Add(dr)
                                     End If
                                 End If
@@ -368,7 +368,7 @@ Partial Public Class FRM_D61_001
                                     dr("New_INSU") = Target_Old_Insu
                                     dr("New_JUR") = Target_Old_Jur
 
-                                    If m_Target.PRD_STATE <> genmPrdState.Add_New Then
+                                    If m_Mode <> MyMode.Add_2 Then
                                         dt.Rows.Add(dr)
                                     End If
                                 End If

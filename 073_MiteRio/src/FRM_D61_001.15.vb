@@ -153,9 +153,9 @@ Partial Public Class FRM_D61_001
             ' calculated with a density or basis weight of 0.
             icnuSQLCmd.AppendLine(" ISNULL(M11.HIJYU, 0) AS HIJYU, ")
             icnuSQLCmd.AppendLine(" ISNULL(M67.METUKE, 0) AS METUKE, ")
-            ' When there is no M12 row, the flag becomes gk_Null. That value falls to the Case
+            ' When there is no M12 row, the flag becomes NotNeed. That value falls to the Case
             ' Else branch below, so the unit weight is calculated from the dimensions.
-            icnuSQLCmd.AppendLine(" ISNULL(M12.JUR_KEI_FL, " & CStr(FKDef.genmJurKeiFl.gk_Null) & ") AS JUR_KEI_FL, ")
+            icnuSQLCmd.AppendLine(" ISNULL(M12.JUR_KEI_FL, " & CStr(FKDef.genmJurKeiFl.NotNeed) & ") AS JUR_KEI_FL, ")
             icnuSQLCmd.AppendLine(" ISNULL(M42.SIRSK_RM, '') AS SIRSK_RM ")
             icnuSQLCmd.AppendLine("FROM ")
             icnuSQLCmd.AppendLine(" M66_KOUSEI_BD AS M66B ")
@@ -313,8 +313,8 @@ Partial Public Class FRM_D61_001
                     '-- 重量計量
                     Select Case udtPrdBd.Kei_JUR_KEI_FL
                         ' For these two flags the stored unit weight is used as it is. Every other
-                        ' flag, including gk_Null, calculates it from the four dimensions.
-                        Case FKDef.genmJurKeiFl.gk_TanInput, FKDef.genmJurKeiFl.gk_KoUnit
+                        ' flag, including NotNeed, calculates it from the four dimensions.
+                        Case FKDef.genmJurKeiFl.JurSur, FKDef.genmJurKeiFl.JurNagasaSur
                             '-- 単位重量
                             udtPrdBd.Z_TANI_JUR = CDec(.Item("TANI_JUR"))                                       '-- 単位重量[Z-前工程]
                             If gkinoPRD_INPUT_KOU_ROW = True Then udtPrdBd.K_TANI_JUR = CDec(.Item("TANI_JUR")) '-- 単位重量[K-工程]
@@ -387,7 +387,7 @@ Partial Public Class FRM_D61_001
                     Select Case udtPrdBd.Hin_GENKA_HOU
                         ' Standard-cost items take the tax-excluded standard unit price. All other
                         ' cost methods take the stock unit price.
-                        Case FKDef.genmGenkaHou.gk_HyouJun         '原価方法＝標準原単価
+                        Case FKDef.genmGenkaHou.StandardCost         '原価方法＝標準原単価
                             '数量管理区分に従った標準原単価[現在出している]
                             If udtPrdBd.Z_G_TANKA_KBN = "K" Then
                                 udtPrdBd.Z_TANKA = udtPrdBd.Hin_JUR_HGEN_TNK_NUKI                           '-- 単価[Z-前工程]
@@ -482,7 +482,7 @@ Partial Public Class FRM_D61_001
                     ' and the input side is cleared after the calculations. The process-side
                     ' warehouse is cleared too. Process-side dimensions, quantity, weight, price
                     ' and amount stay as calculated.
-                    If CInt(.Item("ZAIKO_YOUHI")) = FKDef.genmZaikoYouhi.gk_fuyou Then
+                    If CInt(.Item("ZAIKO_YOUHI")) = FKDef.genmZaikoYouhi.NotNeed Then
                         udtPrdBd.K_SOUKO_CD = ""                    '-- 工程倉庫コード
                         udtPrdBd.K_SOUKO_RM = ""                    '-- 工程倉庫名略名
 

@@ -328,12 +328,12 @@ Partial Public Class FRM_D61_001
 
                 End If
 
-                ' Material unit cost source: the Ryutu cost method takes the purchase prices read
+                ' Material unit cost source: the LastSir cost method takes the purchase prices read
                 ' above, and any other method takes the stock prices. Price class "K" picks the
                 ' JUR_ price, any other class the SUR_ price. The class is compared untrimmed,
                 ' unlike the trimmed value written to the cells.
                 Select Case PI_HinStruct.GENKA_HOU
-                    Case FKDef.genmGenkaHou.Ryutu
+                    Case FKDef.genmGenkaHou.LastSir
                         If PI_HinStruct.G_TANKA_KBN = "K" Then
                             WrkZaiTnk = WrkJurHgenTnkNuki
                         Else

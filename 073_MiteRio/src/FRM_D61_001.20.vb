@@ -29,7 +29,7 @@ Partial Public Class FRM_D61_001
             With Me.m_SpdInfo
 
                 '----用役単位仮数
-                With .Fld(enmSpdFldName.jur_kanzan)
+                With .Fld(fldId.Kou_HIJYU)
                     Dim WW_jur_kanzan As String = SpdComm.GetCellValue_String(Me.spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 '------------------------------
@@ -37,25 +37,25 @@ Partial Public Class FRM_D61_001
 
                 '本数
                 Dim WW_shkHsuIri As Decimal
-                With .Fld(enmSpdFldName.shkHsu)
+                With .Fld(fldId.K_SUNPOU_1)
                     WW_shkHsuIri = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
                 '数量
                 Dim WW_shkSuuIri As Decimal
-                With .Fld(enmSpdFldName.shkSuu)
+                With .Fld(fldId.K_SUNPOU_2)
                     WW_shkSuuIri = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
                 '容量
                 Dim WW_shkMccIri As Decimal
-                With .Fld(enmSpdFldName.shkMcc)
+                With .Fld(fldId.K_SUNPOU_3)
                     WW_shkMccIri = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
                 '重量
                 Dim WW_shkJyuIri As Decimal
-                With .Fld(enmSpdFldName.shkJyu)
+                With .Fld(fldId.K_SUNPOU_4)
                     WW_shkJyuIri = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
@@ -65,25 +65,25 @@ Partial Public Class FRM_D61_001
 
                 '本数
                 Dim WW_siyHsu As Decimal
-                With .Fld(enmSpdFldName.siyHsu)
+                With .Fld(fldId.Z_SUNPOU_1)
                     WW_siyHsu = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
                 '数量
                 Dim WW_siySuu As Decimal
-                With .Fld(enmSpdFldName.siySuu)
+                With .Fld(fldId.Z_SUNPOU_2)
                     WW_siySuu = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
                 '容量
                 Dim WW_siyMcc As Decimal
-                With .Fld(enmSpdFldName.siyMcc)
+                With .Fld(fldId.Z_SUNPOU_3)
                     WW_siyMcc = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
                 '重量
                 Dim WW_siyJyu As Decimal
-                With .Fld(enmSpdFldName.siyJyu)
+                With .Fld(fldId.Z_SUNPOU_4)
                     WW_siyJyu = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
@@ -93,25 +93,25 @@ Partial Public Class FRM_D61_001
 
                 '本数
                 Dim WW_nykHsu As Decimal
-                With .Fld(enmSpdFldName.nykHsu)
+                With .Fld(fldId.N_SUNPOU_1)
                     WW_nykHsu = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
                 '数量
                 Dim WW_nykSuu As Decimal
-                With .Fld(enmSpdFldName.nykSuu)
+                With .Fld(fldId.N_SUNPOU_2)
                     WW_nykSuu = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
                 '容量
                 Dim WW_nykMcc As Decimal
-                With .Fld(enmSpdFldName.nykMcc)
+                With .Fld(fldId.N_SUNPOU_3)
                     WW_nykMcc = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
                 '重量
                 Dim WW_nykJyu As Decimal
-                With .Fld(enmSpdFldName.nykJyu)
+                With .Fld(fldId.N_SUNPOU_4)
                     WW_nykJyu = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
@@ -121,19 +121,19 @@ Partial Public Class FRM_D61_001
 
                 '工程
                 Dim WW_shkTaniJur As Decimal
-                With .Fld(enmSpdFldName.shkTaniJur)
+                With .Fld(fldId.K_TANI_JUR)
                     WW_shkTaniJur = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
                 '材料
                 Dim WW_siyTaniJur As Decimal
-                With .Fld(enmSpdFldName.siyTaniJur)
+                With .Fld(fldId.Z_TANI_JUR)
                     WW_siyTaniJur = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
                 '入庫
                 Dim WW_nykTaniJur As Decimal
-                With .Fld(enmSpdFldName.nykTaniJur)
+                With .Fld(fldId.N_TANI_JUR)
                     WW_nykTaniJur = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
@@ -141,24 +141,24 @@ Partial Public Class FRM_D61_001
                 '------------------------------
                 '単位重量計算対象フラグ
                 Dim WW_jurKeiFl As FKDef.genmJurKeiFl
-                With .Fld(enmSpdFldName.jurKeiFl)
+                With .Fld(fldId.Kei_JUR_KEI_FL)
                     WW_jurKeiFl = CType(SpdComm.GetCellValue_Integer(Me.spd1_Main, PI_FirstRow + .Dan, .Retu), FKDef.genmJurKeiFl)
                 End With
 
                 '用役使用数量（工程）
                 Dim WW_jurSiySuu As Decimal
-                With .Fld(enmSpdFldName.jurSiySuu)
+                With .Fld(fldId.Kou_HIJYU)
                     WW_jurSiySuu = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
                 '用役ロス数量（工程）
                 Dim WW_jurLosSuu As Decimal
-                With .Fld(enmSpdFldName.jurLosSuu)
+                With .Fld(fldId.Hyo_METUKE)
                     WW_jurLosSuu = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
                 Dim WW_syz_LOT As Integer
-                With .Fld(enmSpdFldName.syz_LOT)
+                With .Fld(fldId.LOT_RENBAN)
                     ' This LOT value is captured before the clearing step below. The calculation
                     ' therefore still uses the LOT that was on the row when the method started.
                     WW_syz_LOT = SpdComm.GetCellValue_Integer(Me.spd1_Main, PI_FirstRow + .Dan, .Retu)
@@ -166,17 +166,17 @@ Partial Public Class FRM_D61_001
 
                 'LOT算出フラグ
                 Dim WW_lotFl As FKDef.genmLotFl
-                With .Fld(enmSpdFldName.lotFl)
+                With .Fld(fldId.Hin_LOT_FL)
                     WW_lotFl = CType(SpdComm.GetCellValue_Integer(Me.spd1_Main, PI_FirstRow + .Dan, .Retu), FKDef.genmLotFl)
                 End With
 
                 ' Clearing runs before the line kind is checked, so both LOT cells are emptied
                 ' even when the flag is 0 or no Case matches. Pass False to keep them.
                 If PI_LOT_Clear = True Then
-                    With .Fld(enmSpdFldName.jur_LOT)
+                    With .Fld(fldId.LOT_NO)
                         SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + .Dan, .Retu, "", WW_ChangeSW)
                     End With
-                    With .Fld(enmSpdFldName.syz_LOT)
+                    With .Fld(fldId.LOT_RENBAN)
                         SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + .Dan, .Retu, "", WW_ChangeSW)
                     End With
                 End If
@@ -198,7 +198,7 @@ Partial Public Class FRM_D61_001
                         If WW_jurKeiFl <> 0 Then
                             ' Whatever WW_shkTaniJur holds after the call is written, so with a
                             ' zero flag this branch never overwrites the cell.
-                            With .Fld(enmSpdFldName.shkTaniJur)
+                            With .Fld(fldId.K_TANI_JUR)
                                 SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Dan, .Retu, WW_shkTaniJur, True)
                             End With
                             ' The weight update has its own error handler. A failure there shows
@@ -216,7 +216,7 @@ Partial Public Class FRM_D61_001
 
                         '材料単位重量の照査
                         If WW_jurKeiFl <> 0 Then
-                            With .Fld(enmSpdFldName.siyTaniJur)
+                            With .Fld(fldId.Z_TANI_JUR)
                                 SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Dan, .Retu, WW_siyTaniJur, True)
                             End With
                             Call SpdInput_On_TaniJur(PI_FirstRow, enmSpdOneMeisaiKbn.ZaiLine)
@@ -232,7 +232,7 @@ Partial Public Class FRM_D61_001
 
                         '入庫単位重量の照査
                         If WW_jurKeiFl <> 0 Then
-                            With .Fld(enmSpdFldName.nykTaniJur)
+                            With .Fld(fldId.N_TANI_JUR)
                                 SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Dan, .Retu, WW_nykTaniJur, True)
                             End With
                             Call SpdInput_On_TaniJur(PI_FirstRow, enmSpdOneMeisaiKbn.NyuLine)
@@ -279,19 +279,19 @@ Partial Public Class FRM_D61_001
 
                 '工程
                 Dim WW_shkInsu As Decimal
-                With .Fld(enmSpdFldName.shkInsu)
+                With .Fld(fldId.K_INSU)
                     WW_shkInsu = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
                 '材料
                 Dim WW_siyInsu As Decimal
-                With .Fld(enmSpdFldName.siyInsu)
+                With .Fld(fldId.Z_INSU)
                     WW_siyInsu = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
                 '入庫
                 Dim WW_nykInsu As Decimal
-                With .Fld(enmSpdFldName.nykInsu)
+                With .Fld(fldId.N_INSU)
                     WW_nykInsu = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
@@ -301,19 +301,19 @@ Partial Public Class FRM_D61_001
 
                 '工程
                 Dim WW_shkJur As Decimal
-                With .Fld(enmSpdFldName.shkJur)
+                With .Fld(fldId.K_JUR)
                     WW_shkJur = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
                 '材料
                 Dim WW_siyJur As Decimal
-                With .Fld(enmSpdFldName.siyJur)
+                With .Fld(fldId.Z_JUR)
                     WW_siyJur = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
                 '入庫
                 Dim WW_nykJur As Decimal
-                With .Fld(enmSpdFldName.nykJur)
+                With .Fld(fldId.N_JUR)
                     WW_nykJur = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
@@ -322,7 +322,7 @@ Partial Public Class FRM_D61_001
                 '計算
 
                 '計量区分
-                With .Fld(enmSpdFldName.jurKeiFl)
+                With .Fld(fldId.Kei_JUR_KEI_FL)
                     ' A flag of 0 turns every branch below into a no-op, so no weight cell is
                     ' written and no follow-up runs.
                     WW_jurKeiFl = CType(SpdComm.GetCellValue_Integer(Me.spd1_Main, PI_FirstRow + .Dan, .Retu), FKDef.genmJurKeiFl)
@@ -330,55 +330,55 @@ Partial Public Class FRM_D61_001
 
                 '単位重量（工程）
                 Dim WW_shkTaniJur As Decimal
-                With .Fld(enmSpdFldName.shkTaniJur)
+                With .Fld(fldId.K_TANI_JUR)
                     WW_shkTaniJur = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
                 '単位重量（材料）
                 Dim WW_siyTaniJur As Decimal
-                With .Fld(enmSpdFldName.siyTaniJur)
+                With .Fld(fldId.Z_TANI_JUR)
                     WW_siyTaniJur = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
                 '単位重量（入庫）
                 Dim WW_nykTaniJur As Decimal
-                With .Fld(enmSpdFldName.nykTaniJur)
+                With .Fld(fldId.N_TANI_JUR)
                     WW_nykTaniJur = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
                 '出荷重量
                 Dim WW_shkJyu As Decimal
-                With .Fld(enmSpdFldName.shkJyu)
+                With .Fld(fldId.K_SUNPOU_4)
                     WW_shkJyu = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
                 '材料使用重量
                 Dim WW_siyJyu As Decimal
-                With .Fld(enmSpdFldName.siyJyu)
+                With .Fld(fldId.Z_SUNPOU_4)
                     WW_siyJyu = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
                 '入庫重量
                 Dim WW_nykJyu As Decimal
-                With .Fld(enmSpdFldName.nykJyu)
+                With .Fld(fldId.N_SUNPOU_4)
                     WW_nykJyu = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
                 '端数計算区分
-                With .Fld(enmSpdFldName.jurHsuFl)
+                With .Fld(fldId.Hin_JUR_HSU_FL)
                     WW_jurHsuFl = CType(SpdComm.GetCellValue_Integer(Me.spd1_Main, PI_FirstRow + .Dan, .Retu), FKDef.genmJurHsuFl)
                 End With
 
-                With .Fld(enmSpdFldName.shkTaniJur)
+                With .Fld(fldId.K_TANI_JUR)
                     WW_shkTaniJur = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
-                With .Fld(enmSpdFldName.shkTaniJur)
+                With .Fld(fldId.K_TANI_JUR)
                     WW_shkTaniJur = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
-                With .Fld(enmSpdFldName.siyTaniJur)
+                With .Fld(fldId.Z_TANI_JUR)
                     WW_siyTaniJur = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
-                With .Fld(enmSpdFldName.nykTaniJur)
+                With .Fld(fldId.N_TANI_JUR)
                     WW_nykTaniJur = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
@@ -394,7 +394,7 @@ Partial Public Class FRM_D61_001
                             Call AutoCalc_Jur(WW_jurKeiFl, WW_shkTaniJur, WW_shkJyu, WW_shkInsu, WW_jurHsuFl, WW_shkJur)
                         End If
                         If WW_jurKeiFl <> 0 Then
-                            With .Fld(enmSpdFldName.shkJur)
+                            With .Fld(fldId.K_JUR)
                                 SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Dan, .Retu, WW_shkJur, WW_ChangeSW)
                             End With
                         End If
@@ -405,7 +405,7 @@ Partial Public Class FRM_D61_001
                             Call AutoCalc_Jur(WW_jurKeiFl, WW_siyTaniJur, WW_siyJyu, WW_siyInsu, WW_jurHsuFl, WW_siyJur)
                         End If
                         If WW_jurKeiFl <> 0 Then
-                            With .Fld(enmSpdFldName.siyJur)
+                            With .Fld(fldId.Z_JUR)
                                 SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Dan, .Retu, WW_siyJur, WW_ChangeSW)
                             End With
                         End If
@@ -416,7 +416,7 @@ Partial Public Class FRM_D61_001
                             Call AutoCalc_Jur(WW_jurKeiFl, WW_nykTaniJur, WW_nykJyu, WW_nykInsu, WW_jurHsuFl, WW_nykJur)
                         End If
                         If WW_jurKeiFl <> 0 Then
-                            With .Fld(enmSpdFldName.nykJur)
+                            With .Fld(fldId.N_JUR)
                                 SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Dan, .Retu, WW_nykJur, WW_ChangeSW)
                             End With
                         End If
@@ -427,7 +427,7 @@ Partial Public Class FRM_D61_001
                             Call AutoCalc_Jur(WW_jurKeiFl, WW_shkTaniJur, WW_shkJyu, WW_shkInsu, WW_jurHsuFl, WW_shkJur)
                         End If
                         If WW_jurKeiFl <> 0 Then
-                            With .Fld(enmSpdFldName.shkJur)
+                            With .Fld(fldId.K_JUR)
                                 SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Dan, .Retu, WW_shkJur, WW_ChangeSW)
                             End With
                         End If
@@ -437,7 +437,7 @@ Partial Public Class FRM_D61_001
                             Call AutoCalc_Jur(WW_jurKeiFl, WW_siyTaniJur, WW_siyJyu, WW_siyInsu, WW_jurHsuFl, WW_siyJur)
                         End If
                         If WW_jurKeiFl <> 0 Then
-                            With .Fld(enmSpdFldName.siyJur)
+                            With .Fld(fldId.Z_JUR)
                                 SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Dan, .Retu, WW_siyJur, WW_ChangeSW)
                             End With
                         End If
@@ -447,7 +447,7 @@ Partial Public Class FRM_D61_001
                             Call AutoCalc_Jur(WW_jurKeiFl, WW_nykTaniJur, WW_nykJyu, WW_nykInsu, WW_jurHsuFl, WW_nykJur)
                         End If
                         If WW_jurKeiFl <> 0 Then
-                            With .Fld(enmSpdFldName.nykJur)
+                            With .Fld(fldId.N_JUR)
                                 SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Dan, .Retu, WW_nykJur, WW_ChangeSW)
                             End With
                         End If
@@ -490,11 +490,11 @@ Partial Public Class FRM_D61_001
         Try
             With Me.m_SpdInfo
                 '補助率
-                With .Fld(enmSpdFldName.ritu)
+                With .Fld(fldId.K_KOUSEI_INSU)
                     WW_Ritu = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
-                With .Fld(enmSpdFldName.waribikiFl)
+                With .Fld(fldId.Hin_KNG_HSU_FL)
                     Dim _waribikiFl As Integer = SpdComm.GetCellValue_Integer(Me.spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
@@ -502,10 +502,10 @@ Partial Public Class FRM_D61_001
                 Call AutoCalc_Insu(Me.txtInsu.Value.Value, WW_Ritu, WW_Insu)
 
                 '構成員数
-                With .Fld(enmSpdFldName.shkInsu)
+                With .Fld(fldId.K_INSU)
                     SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Dan, .Retu, WW_Insu, WW_ChangeSW)
                 End With
-                With .Fld(enmSpdFldName.siyInsu)
+                With .Fld(fldId.Z_INSU)
                     SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Dan, .Retu, WW_Insu, WW_ChangeSW)
                 End With
             End With

@@ -43,182 +43,182 @@ Partial Public Class FRM_D61_001
                 ' column Retu. With PI_FirstRow 10 and Dan 1 the cell is on sheet row 11, so
                 ' PI_FirstRow must be the entry's first row.
                 Dim mintJYUTYU_KAITEI_NO As Integer = _
-                        SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.JYUTYU_KAITEI_NO).Dan, .Fld(genColNOs_spd1_Main.JYUTYU_KAITEI_NO).Retu)
+                        SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.MEI_SEQ).Dan, .Fld(fldId.MEI_SEQ).Retu)
                 Dim mintHATYU_NO As String = _
-                    SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.HATYU_NO).Dan, .Fld(genColNOs_spd1_Main.HATYU_NO).Retu)
+                    SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
                 ' With Option Strict Off the integer goes straight into the enum. Any value other
                 ' than genmZaikoYouhi.Need keeps the stock-dependent cells below read-only.
                 wZAIKO_YOUHI = _
-                    SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.ZAIKO_YOUHI).Dan, .Fld(genColNOs_spd1_Main.ZAIKO_YOUHI).Retu)
+                    SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_ZAIKO_YOUHI).Dan, .Fld(fldId.Hin_ZAIKO_YOUHI).Retu)
 
                 '品名ｺｰﾄﾞ取得
                 Dim wHINCD As String = _
-                    SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.HIN_CODE).Dan, .Fld(genColNOs_spd1_Main.HIN_CODE).Retu)
+                    SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.Z_SOUKO_CD).Dan, .Fld(fldId.Z_SOUKO_CD).Retu)
 
                 ' Only genmLotFl.LOT opens STD_LOTS_SU, and only when an order number is present.
-                wmLotFl = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.LOTFL).Dan, .Fld(genColNOs_spd1_Main.LOTFL).Retu)
+                wmLotFl = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_LOT_FL).Dan, .Fld(fldId.Hin_LOT_FL).Retu)
                 '受注変換機能（計画数を編集可にする）20140211
-                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.KEIKAKUSU).Dan, .Fld(genColNOs_spd1_Main.KEIKAKUSU).Retu, True, iColor_Disable)
+                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu, True, iColor_Disable)
 
-                spd1_Main.Cells(PI_FirstRow + .Fld(genColNOs_spd1_Main.NOU_KIGENt).Dan, .Fld(genColNOs_spd1_Main.NOU_KIGENt).Retu).Locked = False
+                spd1_Main.Cells(PI_FirstRow + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu).Locked = False
                 ' NOU_KIGENt, like KEIKAKUSU, is editable whatever the order number holds. Neither
                 ' branch below touches it.
-                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.NOU_KIGENt).Dan, .Fld(genColNOs_spd1_Main.NOU_KIGENt).Retu, True, iColor_Disable)
+                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu, True, iColor_Disable)
                 ' Trim makes an order number of only spaces count as blank, and VB Trim gives an
                 ' empty string for Nothing. If it is blank, order, customer and stock cells are
                 ' locked. If it is filled, they open by the stock and lot flags.
                 If Trim(mintHATYU_NO) = "" Then
 
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.HATYU_NO).Dan, .Fld(genColNOs_spd1_Main.HATYU_NO).Retu, True, iColor_Disable)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.LOT_NO).Dan, .Fld(genColNOs_spd1_Main.LOT_NO).Retu, True, iColor_Disable)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.LOT_KEIKAKUSU).Dan, .Fld(genColNOs_spd1_Main.LOT_KEIKAKUSU).Retu, True, iColor_Disable)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu, True, iColor_Disable)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.LOT_NO).Dan, .Fld(fldId.LOT_NO).Retu, True, iColor_Disable)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.LOT_RENBAN).Dan, .Fld(fldId.LOT_RENBAN).Retu, True, iColor_Disable)
                     ' While the order number is blank, STD_LOTS_SU is editable whatever the lot
                     ' flag says. Nothing as the colour is Color.Empty, the default of the Color
                     ' structure.
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.STD_LOTS_SU).Dan, .Fld(genColNOs_spd1_Main.STD_LOTS_SU).Retu, True, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.LOT_NO).Dan, .Fld(fldId.LOT_NO).Retu, True, Nothing)
 
                     ' These open only once an order number is entered.
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.SITAKENPin_KEIKAKUSU).Dan, .Fld(genColNOs_spd1_Main.SITAKENPin_KEIKAKUSU).Retu, False, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.NOU_KIGENn).Dan, .Fld(genColNOs_spd1_Main.NOU_KIGENn).Retu, False, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.NOU_KIGENk).Dan, .Fld(genColNOs_spd1_Main.NOU_KIGENk).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.KIKAKU).Dan, .Fld(fldId.KIKAKU).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.TANI_NM).Dan, .Fld(fldId.TANI_NM).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu, False, Nothing)
 
                     ' Order and customer details stay read-only until an order number is entered.
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.JYUTYUBI).Dan, .Fld(genColNOs_spd1_Main.JYUTYUBI).Retu, False, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.JYUTYU_NO).Dan, .Fld(genColNOs_spd1_Main.JYUTYU_NO).Retu, False, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.KOKYAKU_NAME).Dan, .Fld(genColNOs_spd1_Main.KOKYAKU_NAME).Retu, False, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.NOSAKI_NAME).Dan, .Fld(genColNOs_spd1_Main.NOSAKI_NAME).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.Z_INSU).Dan, .Fld(fldId.Z_INSU).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.K_INSU).Dan, .Fld(fldId.K_INSU).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.N_INSU).Dan, .Fld(fldId.N_INSU).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.BIKOU).Dan, .Fld(fldId.BIKOU).Retu, False, Nothing)
 
                     ' HIN_CODE, KANSAN_PIN and REMARKS are set only when gunyUSE_SOUKO is Ari.
                     ' Otherwise this method leaves them in whatever state they already had, in
                     ' both branches.
                     If gunyUSE_SOUKO = genmKyokaKbn.Ari Then
-                        SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.HIN_CODE).Dan, .Fld(genColNOs_spd1_Main.HIN_CODE).Retu, False, Nothing)
+                        SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.Z_SOUKO_CD).Dan, .Fld(fldId.Z_SOUKO_CD).Retu, False, Nothing)
                     End If
 
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.ONLINE_NO).Dan, .Fld(genColNOs_spd1_Main.ONLINE_NO).Retu, False, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.BAN).Dan, .Fld(genColNOs_spd1_Main.BAN).Retu, False, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.KOKYAKU_HINMEI1).Dan, .Fld(genColNOs_spd1_Main.KOKYAKU_HINMEI1).Retu, False, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.KOKYAKU_HINMEI2).Dan, .Fld(genColNOs_spd1_Main.KOKYAKU_HINMEI2).Retu, False, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.KOKYAKU_SIYOU1).Dan, .Fld(genColNOs_spd1_Main.KOKYAKU_SIYOU1).Retu, False, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.KOKYAKU_SIYOU2).Dan, .Fld(genColNOs_spd1_Main.KOKYAKU_SIYOU2).Retu, False, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.NB_TAYOU).Dan, .Fld(genColNOs_spd1_Main.NB_TAYOU).Retu, False, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.RYOU_hinmei).Dan, .Fld(genColNOs_spd1_Main.RYOU_hinmei).Retu, False, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.RYOU_siyou1).Dan, .Fld(genColNOs_spd1_Main.RYOU_siyou1).Retu, False, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.RYOU_siyou2).Dan, .Fld(genColNOs_spd1_Main.RYOU_siyou2).Retu, False, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.RYOU_bikou).Dan, .Fld(genColNOs_spd1_Main.RYOU_bikou).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.Z_SUNPOU_1).Dan, .Fld(fldId.Z_SUNPOU_1).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.Z_SUNPOU_2).Dan, .Fld(fldId.Z_SUNPOU_2).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.Z_SUNPOU_3).Dan, .Fld(fldId.Z_SUNPOU_3).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.Z_SUNPOU_4).Dan, .Fld(fldId.Z_SUNPOU_4).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.Z_TANKA).Dan, .Fld(fldId.Z_TANKA).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.K_TANKA).Dan, .Fld(fldId.K_TANKA).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.N_TANKA).Dan, .Fld(fldId.N_TANKA).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.K_SUNPOU_1).Dan, .Fld(fldId.K_SUNPOU_1).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.K_SUNPOU_2).Dan, .Fld(fldId.K_SUNPOU_2).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.K_SUNPOU_3).Dan, .Fld(fldId.K_SUNPOU_3).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.K_SUNPOU_4).Dan, .Fld(fldId.K_SUNPOU_4).Retu, False, Nothing)
 
                     If gunyUSE_SOUKO = genmKyokaKbn.Ari Then
-                        SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.KANSAN_PIN).Dan, .Fld(genColNOs_spd1_Main.KANSAN_PIN).Retu, False, Nothing)
+                        SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.K_SOUKO_CD).Dan, .Fld(fldId.K_SOUKO_CD).Retu, False, Nothing)
                     End If
 
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.HINMEI).Dan, .Fld(genColNOs_spd1_Main.HINMEI).Retu, False, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.SIYOU1).Dan, .Fld(genColNOs_spd1_Main.SIYOU1).Retu, False, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.SIYOU2).Dan, .Fld(genColNOs_spd1_Main.SIYOU2).Retu, False, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.HINMEI_KANA).Dan, .Fld(genColNOs_spd1_Main.HINMEI_KANA).Retu, False, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.SIYOU_KANA).Dan, .Fld(genColNOs_spd1_Main.SIYOU_KANA).Retu, False, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.LOT_TANI).Dan, .Fld(genColNOs_spd1_Main.LOT_TANI).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.N_SUNPOU_1).Dan, .Fld(fldId.N_SUNPOU_1).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.N_SUNPOU_2).Dan, .Fld(fldId.N_SUNPOU_2).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.N_SUNPOU_3).Dan, .Fld(fldId.N_SUNPOU_3).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.N_SUNPOU_4).Dan, .Fld(fldId.N_SUNPOU_4).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.SIRSK_RM).Dan, .Fld(fldId.SIRSK_RM).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.CHECK_MK).Dan, .Fld(fldId.CHECK_MK).Retu, False, Nothing)
 
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.SIYO_SURYO).Dan, .Fld(genColNOs_spd1_Main.SIYO_SURYO).Retu, False, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.SURYO_J).Dan, .Fld(genColNOs_spd1_Main.SURYO_J).Retu, False, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.TANI_J).Dan, .Fld(genColNOs_spd1_Main.TANI_J).Retu, False, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.SURYO_I).Dan, .Fld(genColNOs_spd1_Main.SURYO_I).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.Z_TANI_JUR).Dan, .Fld(fldId.Z_TANI_JUR).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.K_TANI_JUR).Dan, .Fld(fldId.K_TANI_JUR).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.N_TANI_JUR).Dan, .Fld(fldId.N_TANI_JUR).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.Z_G_TANKA_KBN).Dan, .Fld(fldId.Z_G_TANKA_KBN).Retu, False, Nothing)
 
                     If gunyUSE_SOUKO = genmKyokaKbn.Ari Then
-                        SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.REMARKS).Dan, .Fld(genColNOs_spd1_Main.REMARKS).Retu, False, Nothing)
+                        SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.N_SOUKO_CD).Dan, .Fld(fldId.N_SOUKO_CD).Retu, False, Nothing)
                     End If
 
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.TANI_I).Dan, .Fld(genColNOs_spd1_Main.TANI_I).Retu, False, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.KG_LOTS_SU).Dan, .Fld(genColNOs_spd1_Main.KG_LOTS_SU).Retu, False, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.SIJI_RYO_I).Dan, .Fld(genColNOs_spd1_Main.SIJI_RYO_I).Retu, False, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.SIJI_RYO_J).Dan, .Fld(genColNOs_spd1_Main.SIJI_RYO_J).Retu, False, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.ZAITEKI_SITAKE).Dan, .Fld(genColNOs_spd1_Main.ZAITEKI_SITAKE).Retu, False, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.SAISHU_KOUTE).Dan, .Fld(genColNOs_spd1_Main.SAISHU_KOUTE).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.K_G_TANKA_KBN).Dan, .Fld(fldId.K_G_TANKA_KBN).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.N_G_TANKA_KBN).Dan, .Fld(fldId.N_G_TANKA_KBN).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.Z_KIN).Dan, .Fld(fldId.Z_KIN).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.K_KIN).Dan, .Fld(fldId.K_KIN).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.N_KIN).Dan, .Fld(fldId.N_KIN).Retu, False, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.K_KOUSEI_INSU).Dan, .Fld(fldId.K_KOUSEI_INSU).Retu, False, Nothing)
                 Else
                     ' An order number is present. Order number, lot number and lot plan cells stay
                     ' editable, just as in the blank case.
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.HATYU_NO).Dan, .Fld(genColNOs_spd1_Main.HATYU_NO).Retu, True, iColor_Disable)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.LOT_NO).Dan, .Fld(genColNOs_spd1_Main.LOT_NO).Retu, True, iColor_Disable)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.LOT_KEIKAKUSU).Dan, .Fld(genColNOs_spd1_Main.LOT_KEIKAKUSU).Retu, True, iColor_Disable)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.NOU_KIGENk).Dan, .Fld(genColNOs_spd1_Main.NOU_KIGENk).Retu, True, iColor_Disable)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.SITAKENPin_KEIKAKUSU).Dan, .Fld(genColNOs_spd1_Main.SITAKENPin_KEIKAKUSU).Retu, True, Nothing)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.NOU_KIGENn).Dan, .Fld(genColNOs_spd1_Main.NOU_KIGENn).Retu, True, iColor_Disable)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu, True, iColor_Disable)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.LOT_NO).Dan, .Fld(fldId.LOT_NO).Retu, True, iColor_Disable)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.LOT_RENBAN).Dan, .Fld(fldId.LOT_RENBAN).Retu, True, iColor_Disable)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu, True, iColor_Disable)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.KIKAKU).Dan, .Fld(fldId.KIKAKU).Retu, True, Nothing)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.TANI_NM).Dan, .Fld(fldId.TANI_NM).Retu, True, iColor_Disable)
                     ' STD_LOTS_SU opens only for lot-handled items.
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.STD_LOTS_SU).Dan, .Fld(genColNOs_spd1_Main.STD_LOTS_SU).Retu, wmLotFl = genmLotFl.LOT, iColor_Disable)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.LOT_NO).Dan, .Fld(fldId.LOT_NO).Retu, wmLotFl = genmLotFl.LOT, iColor_Disable)
 
                     ' With an order number, order and customer cells are always editable, whatever
                     ' the stock flag says.
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.JYUTYUBI).Dan, .Fld(genColNOs_spd1_Main.JYUTYUBI).Retu, True, iColor_Editable)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.JYUTYU_NO).Dan, .Fld(genColNOs_spd1_Main.JYUTYU_NO).Retu, True, iColor_Editable)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.KOKYAKU_NAME).Dan, .Fld(genColNOs_spd1_Main.KOKYAKU_NAME).Retu, True, iColor_Editable)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.NOSAKI_NAME).Dan, .Fld(genColNOs_spd1_Main.NOSAKI_NAME).Retu, True, iColor_Editable)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.Z_INSU).Dan, .Fld(fldId.Z_INSU).Retu, True, iColor_Editable)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.K_INSU).Dan, .Fld(fldId.K_INSU).Retu, True, iColor_Editable)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.N_INSU).Dan, .Fld(fldId.N_INSU).Retu, True, iColor_Editable)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.BIKOU).Dan, .Fld(fldId.BIKOU).Retu, True, iColor_Editable)
 
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.ONLINE_NO).Dan, .Fld(genColNOs_spd1_Main.ONLINE_NO).Retu, True, iColor_Editable)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.BAN).Dan, .Fld(genColNOs_spd1_Main.BAN).Retu, True, iColor_Editable)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.KOKYAKU_HINMEI1).Dan, .Fld(genColNOs_spd1_Main.KOKYAKU_HINMEI1).Retu, True, iColor_Editable)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.KOKYAKU_HINMEI2).Dan, .Fld(genColNOs_spd1_Main.KOKYAKU_HINMEI2).Retu, True, iColor_Editable)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.KOKYAKU_SIYOU1).Dan, .Fld(genColNOs_spd1_Main.KOKYAKU_SIYOU1).Retu, True, iColor_Editable)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.KOKYAKU_SIYOU2).Dan, .Fld(genColNOs_spd1_Main.KOKYAKU_SIYOU2).Retu, True, iColor_Editable)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.NB_TAYOU).Dan, .Fld(genColNOs_spd1_Main.NB_TAYOU).Retu, True, iColor_Editable)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.Z_SUNPOU_1).Dan, .Fld(fldId.Z_SUNPOU_1).Retu, True, iColor_Editable)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.Z_SUNPOU_2).Dan, .Fld(fldId.Z_SUNPOU_2).Retu, True, iColor_Editable)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.Z_SUNPOU_3).Dan, .Fld(fldId.Z_SUNPOU_3).Retu, True, iColor_Editable)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.Z_SUNPOU_4).Dan, .Fld(fldId.Z_SUNPOU_4).Retu, True, iColor_Editable)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.Z_TANKA).Dan, .Fld(fldId.Z_TANKA).Retu, True, iColor_Editable)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.K_TANKA).Dan, .Fld(fldId.K_TANKA).Retu, True, iColor_Editable)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.N_TANKA).Dan, .Fld(fldId.N_TANKA).Retu, True, iColor_Editable)
 
                     If gunyUSE_SOUKO = genmKyokaKbn.Ari Then
                         ' HIN_CODE follows the stock rule like the name fields, but it takes the
                         ' customer-field colour.
-                        SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.HIN_CODE).Dan, .Fld(genColNOs_spd1_Main.HIN_CODE).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Editable)
+                        SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.Z_SOUKO_CD).Dan, .Fld(fldId.Z_SOUKO_CD).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Editable)
                     End If
 
                     ' KOKYAKU_SIYOU1 and KOKYAKU_SIYOU2 were already set above with the same
                     ' arguments. The last call on a cell decides its state, so both places must
                     ' change together.
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.KOKYAKU_SIYOU1).Dan, .Fld(genColNOs_spd1_Main.KOKYAKU_SIYOU1).Retu, True, iColor_Editable)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.KOKYAKU_SIYOU2).Dan, .Fld(genColNOs_spd1_Main.KOKYAKU_SIYOU2).Retu, True, iColor_Editable)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.Z_TANKA).Dan, .Fld(fldId.Z_TANKA).Retu, True, iColor_Editable)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.K_TANKA).Dan, .Fld(fldId.K_TANKA).Retu, True, iColor_Editable)
 
                     ' Name, spec and unit fields open only when stock is needed. Otherwise they
                     ' are locked even with an order number.
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.RYOU_hinmei).Dan, .Fld(genColNOs_spd1_Main.RYOU_hinmei).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Disable)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.RYOU_siyou1).Dan, .Fld(genColNOs_spd1_Main.RYOU_siyou1).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Disable)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.RYOU_siyou2).Dan, .Fld(genColNOs_spd1_Main.RYOU_siyou2).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Disable)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.RYOU_bikou).Dan, .Fld(genColNOs_spd1_Main.RYOU_bikou).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Disable)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.K_SUNPOU_1).Dan, .Fld(fldId.K_SUNPOU_1).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Disable)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.K_SUNPOU_2).Dan, .Fld(fldId.K_SUNPOU_2).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Disable)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.K_SUNPOU_3).Dan, .Fld(fldId.K_SUNPOU_3).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Disable)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.K_SUNPOU_4).Dan, .Fld(fldId.K_SUNPOU_4).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Disable)
 
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.HINMEI).Dan, .Fld(genColNOs_spd1_Main.HINMEI).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Disable)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.SIYOU1).Dan, .Fld(genColNOs_spd1_Main.SIYOU1).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Disable)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.SIYOU2).Dan, .Fld(genColNOs_spd1_Main.SIYOU2).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Disable)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.HINMEI_KANA).Dan, .Fld(genColNOs_spd1_Main.HINMEI_KANA).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Disable)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.SIYOU_KANA).Dan, .Fld(genColNOs_spd1_Main.SIYOU_KANA).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Disable)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.N_SUNPOU_1).Dan, .Fld(fldId.N_SUNPOU_1).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Disable)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.N_SUNPOU_2).Dan, .Fld(fldId.N_SUNPOU_2).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Disable)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.N_SUNPOU_3).Dan, .Fld(fldId.N_SUNPOU_3).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Disable)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.N_SUNPOU_4).Dan, .Fld(fldId.N_SUNPOU_4).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Disable)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.SIRSK_RM).Dan, .Fld(fldId.SIRSK_RM).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Disable)
 
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.LOT_TANI).Dan, .Fld(genColNOs_spd1_Main.LOT_TANI).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Disable)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.CHECK_MK).Dan, .Fld(fldId.CHECK_MK).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Disable)
 
                     If gunyUSE_SOUKO = genmKyokaKbn.Ari Then
                         ' KANSAN_PIN opens only when stock is needed; the condition is the same
                         ' test taken twice.
-                        SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.KANSAN_PIN).Dan, .Fld(genColNOs_spd1_Main.KANSAN_PIN).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need AndAlso wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Disable)
+                        SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.K_SOUKO_CD).Dan, .Fld(fldId.K_SOUKO_CD).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need AndAlso wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Disable)
                     End If
 
                     ' HINMEI_KANA and SIYOU_KANA are set a second time here with the same rule.
                     ' This later call is the one that takes effect.
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.HINMEI_KANA).Dan, .Fld(genColNOs_spd1_Main.HINMEI_KANA).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Disable)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.SIYOU_KANA).Dan, .Fld(genColNOs_spd1_Main.SIYOU_KANA).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Disable)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.N_SUNPOU_4).Dan, .Fld(fldId.N_SUNPOU_4).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Disable)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.SIRSK_RM).Dan, .Fld(fldId.SIRSK_RM).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Disable)
 
                     ' Quantity fields use the second editable colour, so they stand apart from the
                     ' customer fields. They too open only when stock is needed.
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.SIYO_SURYO).Dan, .Fld(genColNOs_spd1_Main.SIYO_SURYO).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Editable2)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.SURYO_J).Dan, .Fld(genColNOs_spd1_Main.SURYO_J).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Editable2)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.TANI_J).Dan, .Fld(genColNOs_spd1_Main.TANI_J).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Editable2)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.SURYO_I).Dan, .Fld(genColNOs_spd1_Main.SURYO_I).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Editable2)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.TANI_I).Dan, .Fld(genColNOs_spd1_Main.TANI_I).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Editable2)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.KG_LOTS_SU).Dan, .Fld(genColNOs_spd1_Main.KG_LOTS_SU).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Editable2)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.SIJI_RYO_I).Dan, .Fld(genColNOs_spd1_Main.SIJI_RYO_I).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Editable2)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.SIJI_RYO_J).Dan, .Fld(genColNOs_spd1_Main.SIJI_RYO_J).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Editable2)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.ZAITEKI_SITAKE).Dan, .Fld(genColNOs_spd1_Main.ZAITEKI_SITAKE).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Editable2)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.SAISHU_KOUTE).Dan, .Fld(genColNOs_spd1_Main.SAISHU_KOUTE).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Editable2)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.Z_TANI_JUR).Dan, .Fld(fldId.Z_TANI_JUR).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Editable2)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.K_TANI_JUR).Dan, .Fld(fldId.K_TANI_JUR).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Editable2)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.N_TANI_JUR).Dan, .Fld(fldId.N_TANI_JUR).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Editable2)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.Z_G_TANKA_KBN).Dan, .Fld(fldId.Z_G_TANKA_KBN).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Editable2)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.K_G_TANKA_KBN).Dan, .Fld(fldId.K_G_TANKA_KBN).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Editable2)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.N_G_TANKA_KBN).Dan, .Fld(fldId.N_G_TANKA_KBN).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Editable2)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.Z_KIN).Dan, .Fld(fldId.Z_KIN).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Editable2)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.K_KIN).Dan, .Fld(fldId.K_KIN).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Editable2)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.N_KIN).Dan, .Fld(fldId.N_KIN).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Editable2)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.K_KOUSEI_INSU).Dan, .Fld(fldId.K_KOUSEI_INSU).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Editable2)
 
                     If gunyUSE_SOUKO = genmKyokaKbn.Ari Then
-                        SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.REMARKS).Dan, .Fld(genColNOs_spd1_Main.REMARKS).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Editable2)
+                        SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.N_SOUKO_CD).Dan, .Fld(fldId.N_SOUKO_CD).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Editable2)
                     End If
 
                     ' SIJI_RYO_J and ZAITEKI_SITAKE are set again with the same rule as above. Any
                     ' change must be made here as well.
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.SIJI_RYO_J).Dan, .Fld(genColNOs_spd1_Main.SIJI_RYO_J).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Editable2)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genColNOs_spd1_Main.ZAITEKI_SITAKE).Dan, .Fld(genColNOs_spd1_Main.ZAITEKI_SITAKE).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Editable2)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.K_KIN).Dan, .Fld(fldId.K_KIN).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Editable2)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.N_KIN).Dan, .Fld(fldId.N_KIN).Retu, wZAIKO_YOUHI = genmZaikoYouhi.Need, iColor_Editable2)
                 End If
 
             End With

@@ -276,36 +276,36 @@ Partial Public Class FRM_D61_001
                     ' Signs are checked only for cells that are editable in the grid, so values in
                     ' locked cells never raise the sign warning.
                     L_IrisuSiyou = SpdComm.GetCellState_Editable(spd1_Main, _
-                            L_Col + m_SpdInfo.Fld(Scr_BD.K_INSU).Dan, m_SpdInfo.Fld(Scr_BD.K_INSU).Retu)
+                            L_Col + m_SpdInfo.Fld(fldId.K_INSU).Dan, m_SpdInfo.Fld(fldId.K_INSU).Retu)
                     L_JyuryoSiyou = SpdComm.GetCellState_Editable(spd1_Main, _
-                            L_Col + m_SpdInfo.Fld(Scr_BD.K_JUR).Dan, m_SpdInfo.Fld(Scr_BD.K_JUR).Retu)
+                            L_Col + m_SpdInfo.Fld(fldId.K_JUR).Dan, m_SpdInfo.Fld(fldId.K_JUR).Retu)
                     L_TankaSiyou = SpdComm.GetCellState_Editable(spd1_Main, _
-                            L_Col + m_SpdInfo.Fld(Scr_BD.K_TANKA).Dan, m_SpdInfo.Fld(Scr_BD.K_TANKA).Retu)
+                            L_Col + m_SpdInfo.Fld(fldId.K_TANKA).Dan, m_SpdInfo.Fld(fldId.K_TANKA).Retu)
                     L_KingakuSiyou = SpdComm.GetCellState_Editable(spd1_Main, _
-                            L_Col + m_SpdInfo.Fld(Scr_BD.K_KIN).Dan, m_SpdInfo.Fld(Scr_BD.K_KIN).Retu)
+                            L_Col + m_SpdInfo.Fld(fldId.K_KIN).Dan, m_SpdInfo.Fld(fldId.K_KIN).Retu)
 
                     Dim L_ZIIrisuSiyou As Boolean = SpdComm.GetCellState_Editable(spd1_Main, _
-                            L_Col + m_SpdInfo.Fld(Scr_BD.Z_INSU).Dan, m_SpdInfo.Fld(Scr_BD.Z_INSU).Retu)
+                            L_Col + m_SpdInfo.Fld(fldId.Z_INSU).Dan, m_SpdInfo.Fld(fldId.Z_INSU).Retu)
                     Dim L_ZIJyuryoSiyou As Boolean = SpdComm.GetCellState_Editable(spd1_Main, _
-                            L_Col + m_SpdInfo.Fld(Scr_BD.Z_JUR).Dan, m_SpdInfo.Fld(Scr_BD.Z_JUR).Retu)
+                            L_Col + m_SpdInfo.Fld(fldId.Z_JUR).Dan, m_SpdInfo.Fld(fldId.Z_JUR).Retu)
                     Dim L_ZITankaSiyou As Boolean = SpdComm.GetCellState_Editable(spd1_Main, _
-                            L_Col + m_SpdInfo.Fld(Scr_BD.Z_TANKA).Dan, m_SpdInfo.Fld(Scr_BD.Z_TANKA).Retu)
+                            L_Col + m_SpdInfo.Fld(fldId.Z_TANKA).Dan, m_SpdInfo.Fld(fldId.Z_TANKA).Retu)
                     Dim L_ZIKingakuSiyou As Boolean = SpdComm.GetCellState_Editable(spd1_Main, _
-                            L_Col + m_SpdInfo.Fld(Scr_BD.Z_KIN).Dan, m_SpdInfo.Fld(Scr_BD.Z_KIN).Retu)
+                            L_Col + m_SpdInfo.Fld(fldId.Z_KIN).Dan, m_SpdInfo.Fld(fldId.Z_KIN).Retu)
 
                     Dim L_NIIrisuSiyou As Boolean = SpdComm.GetCellState_Editable(spd1_Main, _
-                            L_Col + m_SpdInfo.Fld(Scr_BD.N_INSU).Dan, m_SpdInfo.Fld(Scr_BD.N_INSU).Retu)
+                            L_Col + m_SpdInfo.Fld(fldId.N_INSU).Dan, m_SpdInfo.Fld(fldId.N_INSU).Retu)
                     Dim L_NIJyuryoSiyou As Boolean = SpdComm.GetCellState_Editable(spd1_Main, _
-                            L_Col + m_SpdInfo.Fld(Scr_BD.N_JUR).Dan, m_SpdInfo.Fld(Scr_BD.N_JUR).Retu)
+                            L_Col + m_SpdInfo.Fld(fldId.N_JUR).Dan, m_SpdInfo.Fld(fldId.N_JUR).Retu)
                     Dim L_NITankaSiyou As Boolean = SpdComm.GetCellState_Editable(spd1_Main, _
-                            L_Col + m_SpdInfo.Fld(Scr_BD.N_TANKA).Dan, m_SpdInfo.Fld(Scr_BD.N_TANKA).Retu)
+                            L_Col + m_SpdInfo.Fld(fldId.N_TANKA).Dan, m_SpdInfo.Fld(fldId.N_TANKA).Retu)
                     Dim L_NIKingakuSiyou As Boolean = SpdComm.GetCellState_Editable(spd1_Main, _
-                            L_Col + m_SpdInfo.Fld(Scr_BD.N_KIN).Dan, m_SpdInfo.Fld(Scr_BD.N_KIN).Retu)
+                            L_Col + m_SpdInfo.Fld(fldId.N_KIN).Dan, m_SpdInfo.Fld(fldId.N_KIN).Retu)
 
                     ' The first failing line stops the loop. Later lines are not checked until
                     ' this one passes.
                     If Trim(m_PrdNew.Bd(L_Row).HIN_CD) = "" Then
-                        With m_SpdInfo.Fld(Scr_BD.HIN_CD)
+                        With m_SpdInfo.Fld(fldId.HIN_CD)
                             PO_ErrRow = L_Col + .Dan
                             PO_ErrCol = .Retu
                         End With
@@ -314,7 +314,7 @@ Partial Public Class FRM_D61_001
                     End If
                     'チェック　商品コードと完成品コードが同じであれば弾く
                     If Trim(m_PrdNew.Bd(L_Row).HIN_CD) = Trim(txtKanseihinCd.Text) Then
-                        With m_SpdInfo.Fld(Scr_BD.HIN_CD)
+                        With m_SpdInfo.Fld(fldId.HIN_CD)
                             PO_ErrRow = L_Col + .Dan
                             PO_ErrCol = .Retu
                         End With
@@ -328,7 +328,7 @@ Partial Public Class FRM_D61_001
                         ' leave PO_ErrMsg as the lookup set it.
                         L_Kekka = FK02_Search_Hin(m_PrdNew.Bd(L_Row).HIN_CD, False, FK02.FK02Siyokbn.SiyoAll, "", "", "", 0, 0, 0, 0, 0, 0, 0)
                         If L_Kekka <> 0 Then
-                            With m_SpdInfo.Fld(Scr_BD.HIN_CD)
+                            With m_SpdInfo.Fld(fldId.HIN_CD)
                                 PO_ErrRow = L_Col + .Dan
                                 PO_ErrCol = .Retu
                             End With
@@ -339,7 +339,7 @@ Partial Public Class FRM_D61_001
                         End If
                         '諸経費チェック
                         If gusrFK02_Hin.SYOKEIHI_FL = 1 Then
-                            With m_SpdInfo.Fld(Scr_BD.HIN_CD)
+                            With m_SpdInfo.Fld(fldId.HIN_CD)
                                 PO_ErrRow = L_Col + .Dan
                                 PO_ErrCol = .Retu
                             End With
@@ -353,7 +353,7 @@ Partial Public Class FRM_D61_001
                     If gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari AndAlso _
                             m_PrdNew.Bd(L_Row).Hin_ZAIKO_YOUHI = FKDef.genmZaikoYouhi.Need _
                             AndAlso m_PrdNew.Bd(L_Row).Z_SOUKO_CD.Trim = "" Then
-                        With m_SpdInfo.Fld(Scr_BD.Z_SOUKO_RM)
+                        With m_SpdInfo.Fld(fldId.Z_SOUKO_RM)
                             PO_ErrRow = L_Col + .Dan
                             PO_ErrCol = .Retu
                         End With
@@ -366,7 +366,7 @@ Partial Public Class FRM_D61_001
                             AndAlso m_PrdNew.Bd(L_Row).N_SOUKO_CD.Trim = "" _
                             AndAlso (m_PrdNew.Bd(L_Row).N_INSU <> 0 _
                             Or m_PrdNew.Bd(L_Row).N_JUR <> 0) Then
-                        With m_SpdInfo.Fld(Scr_BD.N_SOUKO_RM)
+                        With m_SpdInfo.Fld(fldId.N_SOUKO_RM)
                             PO_ErrRow = L_Col + .Dan
                             PO_ErrCol = .Retu
                         End With
@@ -381,7 +381,7 @@ Partial Public Class FRM_D61_001
                         If gunyLOT_YOUHI = FKDef.genmLotYouhi.Need Then
                             If m_PrdNew.Bd(L_Row).Z_SOUKO_CD = "" Then
                             Else
-                                With m_SpdInfo.Fld(Scr_BD.LOT_NO)
+                                With m_SpdInfo.Fld(fldId.LOT_NO)
                                     PO_ErrRow = L_Col + .Dan
                                     PO_ErrCol = .Retu
                                 End With
@@ -390,7 +390,7 @@ Partial Public Class FRM_D61_001
 
                             End If
                         Else
-                            With m_SpdInfo.Fld(Scr_BD.HIN_CD)
+                            With m_SpdInfo.Fld(fldId.HIN_CD)
                                 PO_ErrRow = L_Col + .Dan
                                 PO_ErrCol = .Retu
                             End With
@@ -417,7 +417,7 @@ Partial Public Class FRM_D61_001
                                 Case 100, 200
                                     If gunyCHECK_ZAIKO = FKDef.genmCheck3Type.Warning Then
                                         '警告
-                                        With m_SpdInfo.Fld(Scr_BD.HIN_CD)
+                                        With m_SpdInfo.Fld(fldId.HIN_CD)
                                             PO_ErrRow = L_Col + .Dan
                                             PO_ErrCol = .Retu
                                         End With
@@ -448,14 +448,14 @@ Partial Public Class FRM_D61_001
                                         End If
                                     Else
                                         'NG
-                                        With m_SpdInfo.Fld(Scr_BD.HIN_CD)
+                                        With m_SpdInfo.Fld(fldId.HIN_CD)
                                             PO_ErrRow = L_Col + .Dan
                                             PO_ErrCol = .Retu
                                         End With
                                         Exit Try
                                     End If
                                 Case Else
-                                    With m_SpdInfo.Fld(Scr_BD.HIN_CD)
+                                    With m_SpdInfo.Fld(fldId.HIN_CD)
                                         PO_ErrRow = L_Col + .Dan
                                         PO_ErrCol = .Retu
                                     End With
@@ -507,7 +507,7 @@ Partial Public Class FRM_D61_001
                     End If
 
                     If L_NG Then
-                        With m_SpdInfo.Fld(Scr_BD.HIN_CD)
+                        With m_SpdInfo.Fld(fldId.HIN_CD)
                             PO_ErrRow = L_Col + .Dan
                             PO_ErrCol = .Retu
                         End With
@@ -538,7 +538,7 @@ Partial Public Class FRM_D61_001
 
             '少なくとも1行以上入力ないとエラー
             If m_BdTotal.LineCnt = 0 Then
-                With m_SpdInfo.Fld(Scr_BD.HIN_CD)
+                With m_SpdInfo.Fld(fldId.HIN_CD)
                     PO_ErrRow = 0 + .Dan
                     PO_ErrCol = .Retu
                 End With
@@ -552,7 +552,7 @@ Partial Public Class FRM_D61_001
             End If
             ' The upper limit is 255 lines. The error points at the last detail in Bd.
             If m_BdTotal.LineCnt > 255 Then
-                With m_SpdInfo.Fld(Scr_BD.HIN_CD)
+                With m_SpdInfo.Fld(fldId.HIN_CD)
                     PO_ErrRow = (m_PrdNew.Bd.Count - 1) * m_SpdInfo.DanSuu + .Dan
                     PO_ErrCol = .Retu
                 End With

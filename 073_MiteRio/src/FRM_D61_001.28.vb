@@ -8,12 +8,12 @@ Partial Public Class FRM_D61_001
 #Region "在庫チェック用関数2"
     ''' <summary>
     ''' Returns 0 when there is nothing to warn about, 100 with a message when stock is short, and
-    ''' C_ERR_UNKNOWN with a message on failure. Weight-managed items compare weights, and every
+    ''' FUNCTION_UNDEF_ERR_CODE with a message on failure. Weight-managed items compare weights, and every
     ''' other management kind compares counts. The priority setting picks effective stock over
     ''' actual stock.
     ''' </summary>
     Private Function ZaikoCheck2(PI_SoukoCd As String, PI_SoukoRm As String, PI_HinCd As String, PI_Sunpou1 As Decimal, PI_Sunpou2 As Decimal, PI_Sunpou3 As Decimal, PI_Sunpou4 As Decimal, PI_SurKanriKbn As FKDef.genmSurKanriKbn, ByRef PO_ErrMsg As String) As Integer
-        Dim FuncRtn As Integer = C_ERR_UNKNOWN
+        Dim FuncRtn As Integer = FUNCTION_UNDEF_ERR_CODE
         Dim nRtn As Integer
         Dim wk_GenZaiko As typGenZaiko
         Dim wk_HimitukeYmd As String
@@ -55,8 +55,8 @@ Partial Public Class FRM_D61_001
                                 PI_Sunpou1, PI_Sunpou2, PI_Sunpou3, PI_Sunpou4, _
                                 m_KjnDate.ZaikoKjnYmd, _
                                 wk_GenZaiko, PO_ErrMsg)
-            If nRtn = C_ERR_UNKNOWN Then Exit Try
-            ' Any result other than zero or C_ERR_UNKNOWN is taken as no stock registered, and no
+            If nRtn = FUNCTION_UNDEF_ERR_CODE Then Exit Try
+            ' Any result other than zero or FUNCTION_UNDEF_ERR_CODE is taken as no stock registered, and no
             ' warning is given.
             If nRtn <> 0 Then
                 FuncRtn = 0
@@ -179,7 +179,7 @@ Partial Public Class FRM_D61_001
             ByRef PO_ErrMsg As String
         ) As Integer
 
-        Dim FuncRtn As Integer = C_ERR_UNKNOWN      ' 戻り値
+        Dim FuncRtn As Integer = FUNCTION_UNDEF_ERR_CODE      ' 戻り値
 
         Dim nMaxMei As Integer
         Dim i As Integer
@@ -227,14 +227,14 @@ Partial Public Class FRM_D61_001
                     tLotInfo.CheckLotRenbanList.Add(m_PrdNew.LOT_RENBAN)
                 End If
                 If tLotInfo.CheckLotRenbanList.Count() <> 0 Then
-                    ' A refusal here leaves the result at C_ERR_UNKNOWN with an empty message.
-                    If FK29LotCheck.ShowSansyo(Me, tLotInfo) <> C_ERR_NONE Then
+                    ' A refusal here leaves the result at FUNCTION_UNDEF_ERR_CODE with an empty message.
+                    If FK29LotCheck.ShowSansyo(Me, tLotInfo) <> C_OK Then
                         Exit Try
                     End If
                 End If
             End If
 
-            FuncRtn = C_ERR_NONE
+            FuncRtn = C_OK
 
         Catch ex As Exception
             Dim st As New StackTrace(0, True)
@@ -269,7 +269,7 @@ Partial Public Class FRM_D61_001
         '
         '備考：   抽出したレコードはレコードセットを解放する
         '********************************************************************************
-        Dim FuncRtn As Integer = C_ERR_UNKNOWN
+        Dim FuncRtn As Integer = FUNCTION_UNDEF_ERR_CODE
 
         Dim exCom As Com01Def.Com01Err
         Dim strSelect As String
@@ -295,11 +295,11 @@ Partial Public Class FRM_D61_001
             exCom = FK01.gcnnMain.ExecuteAdapter(strSelect, ds, "")
 
             If exCom <> Com01Def.Com01Err.Ok Then
-                ' No matching data returns C_ERR_NO_DATA with an empty message, while any other
-                ' failure returns C_ERR_UNKNOWN with a message.
+                ' No matching data returns C_ERR_NODATA with an empty message, while any other
+                ' failure returns FUNCTION_UNDEF_ERR_CODE with a message.
                 If exCom = Com01Def.Com01Err.Inv Then
                     '該当データなし
-                    FuncRtn = C_ERR_NO_DATA
+                    FuncRtn = C_ERR_NODATA
                     Exit Try
                 End If
                 '発注データ読み込みに失敗
@@ -307,7 +307,7 @@ Partial Public Class FRM_D61_001
                 Exit Try
             End If
 
-            FuncRtn = C_ERR_NONE
+            FuncRtn = C_OK
 
         Catch ex As Exception
             Dim st As New StackTrace(0, True)
@@ -382,7 +382,7 @@ Partial Public Class FRM_D61_001
             ByVal PI_SyoriType As enmDoujiHtuType, _
             ByRef PO_ErrMsg As String) As Integer
 
-        Dim nRtn As Integer = C_ERR_UNKNOWN
+        Dim nRtn As Integer = FUNCTION_UNDEF_ERR_CODE
         Dim exCom As Com01Def.Com01Err
         Dim strSQL As New System.Text.StringBuilder()
         Dim ds As DataSet = Nothing
@@ -455,7 +455,7 @@ Partial Public Class FRM_D61_001
                     PO_ErrMsg = "発注データボディの読み込みに失敗しました。"
                     Exit Try
             End Select
-            nRtn = C_ERR_NONE
+            nRtn = C_OK
 
         Catch ex As Exception
             Dim st As New StackTrace(0, True)
@@ -487,7 +487,7 @@ Partial Public Class FRM_D61_001
                 ' -150 and -100 are both reported as Warikomi rather than as a plain error.
                 If nRtn = -150 OrElse nRtn = -100 Then
                     m_BgKousin.Result = bgKousinResult.Warikomi
-                ElseIf nRtn = C_ERR_NONE Then
+                ElseIf nRtn = C_OK Then
                     m_BgKousin.Result = bgKousinResult.Ok
                 Else
                     m_BgKousin.Result = bgKousinResult.Err
@@ -496,7 +496,7 @@ Partial Public Class FRM_D61_001
                 nRtn = m_clsPrd.UpdateOneDenpyo(m_PrdNew, m_BgKousin.MntYmd, True, m_BgKousin.ErrMsg, True, False, True)
                 If nRtn = -150 OrElse nRtn = -100 Then
                     m_BgKousin.Result = bgKousinResult.Warikomi
-                ElseIf nRtn = C_ERR_NONE Then
+                ElseIf nRtn = C_OK Then
                     m_BgKousin.Result = bgKousinResult.Ok
                 Else
                     m_BgKousin.Result = bgKousinResult.Err
@@ -505,7 +505,7 @@ Partial Public Class FRM_D61_001
                 nRtn = m_clsPrd.DeleteOneDenpyo(m_PrdOld, m_BgKousin.MntYmd, True, m_BgKousin.ErrMsg, True)
                 If nRtn = -150 OrElse nRtn = -100 Then
                     m_BgKousin.Result = bgKousinResult.Warikomi
-                ElseIf nRtn = C_ERR_NONE Then
+                ElseIf nRtn = C_OK Then
                     m_BgKousin.Result = bgKousinResult.Ok
                 Else
                     m_BgKousin.Result = bgKousinResult.Err
@@ -545,7 +545,7 @@ Partial Public Class FRM_D61_001
             End If
 
             ' When the immediate slip is started, simultaneous ordering is not offered here.
-            If m_nSokudenType <> enmSokudenType.Hon Then
+            If m_nSokudenType <> enmSokudenType.PrdLst Then
                 bIsKicked = Sokuden_Mit(strErrMsg)
                 If bIsKicked Then Exit Try
             End If
@@ -625,13 +625,13 @@ Partial Public Class FRM_D61_001
                 If CheckHyojiPG(C_PRDLST_PGID, _
                                 "生産票", _
                                 "生産票の即時発行", _
-                                PO_ErrMsg) <> C_ERR_NONE Then
+                                PO_ErrMsg) <> C_OK Then
                     Exit Function
                 End If
 
                 'プログラム起動管理起動
                 nRtn = FK01.FK01_FncEntry_PGID(.TargetPgId, strWPCName, strHostName, PO_ErrMsg, False)
-                If nRtn <> C_ERR_NONE Then
+                If nRtn <> C_OK Then
                     ' A positive result means the program is already running, and the message
                     ' names that host. Any nonzero result gets the advice to print later from the
                     ' menu.

@@ -314,18 +314,18 @@ Partial Public Class FRM_D61_001
 
         Try
             Select Case m_BgKousin.Result
-                Case bgKousinResult.DataEntryOk, bgKousinResult.DataEntryNg     '更新終了
+                Case bgKousinResult.Ok, bgKousinResult.Err     '更新終了
                     Select Case m_BgKousin.TaskType
                         Case bgKousinType.DataInsert    '新規登録
                             SubChangeMode(MyMode.Add_1)
-                            If m_BgKousin.Result = bgKousinResult.DataEntryOk Then
+                            If m_BgKousin.Result = bgKousinResult.Ok Then
                                 m_KjnDate.DefaultDenYmd = m_PrdNew.DEN_YMD
                                 m_Target.DATA_NO = 0
                             End If
                             ' With manual numbering the number box gets focus. Otherwise txtJyuNo
                             ' gets it when it is a tab stop, else txtKanseihinCd.
                             If m_Saiban.SAIBANHOU <> genmSaibanHou.Nyuryoku Then
-                                If m_BgKousin.Result = bgKousinResult.DataEntryOk Then
+                                If m_BgKousin.Result = bgKousinResult.Ok Then
                                     With txtDenNo
                                         ' Next number for automatic numbering: saving slip 1005
                                         ' leaves "1006" in the box.
@@ -403,7 +403,7 @@ Partial Public Class FRM_D61_001
             ' Only after a successful update or delete while the flag is set: a simulated F4 on
             ' the number box.
             If m_bAutoDenpyoBox = True Then '初期表示時⇒F4処理
-                If m_BgKousin.Result = bgKousinResult.DataEntryOk AndAlso
+                If m_BgKousin.Result = bgKousinResult.Ok AndAlso
                    (m_Mode = MyMode.Edit_1 OrElse m_Mode = MyMode.Delete_1) Then
                     txtDenNo_KeyDown(txtDenNo, New KeyEventArgs(Keys.F4))
                 End If

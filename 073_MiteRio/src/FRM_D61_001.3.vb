@@ -28,7 +28,7 @@ Partial Public Class FRM_D61_001
 
                 Dim sTmp As String = ""
                 FK01.FK01_FncToTopGamen(Me.Handle, sTmp)
-                If iRtn = ProcessResult.OK Then
+                If iRtn = Com01Def.Com01Err.Ok Then
                     txtDenNo.Text = sPrdList(0).DEN_NO
                     ' Modified is cleared after each programmatic set so that Validating does not
                     ' query again and overwrite these values.
@@ -79,7 +79,7 @@ Case_Enter:
                     iRtn = FK03PRD.ShowSansyo(Me, sPrdList, False, False, FK03PRD.genmFK03PRDInitialCond_LogData.OutOfUse)
                     Dim sTmp As String = ""
                     FK01.FK01_FncToTopGamen(Me.Handle, sTmp)
-                    If iRtn = ProcessResult.OK Then
+                    If iRtn = Com01Def.Com01Err.Ok Then
                         With sPrdList(0)
                             txtDenNo.Text = .DEN_NO
                             txtDenNo.Modified = False
@@ -142,7 +142,7 @@ Case_Else:
                         .OrderBy = "PH.DEN_YMD DESC, PH.DATA_NO DESC"
 
                         iRtn = Me.m_clsPrd.GetDenpyoLst(sPrdList, sMsg, True)
-                        If iRtn = ProcessResult.OK Then ' Read OK
+                        If iRtn = Com01Def.Com01Err.Ok Then ' Read OK
                             Dim idx As Integer = 0
                             ' Rows come newest first (slip date, then data number, both
                             ' descending), so with one match index 0 is used, and with several the
@@ -253,7 +253,7 @@ Case_Else:
                     Dim sTmp As String = ""
                     FK01.FK01_FncToTopGamen(Me.Handle, sTmp)
 
-                    If iRtn <> ProcessResult.OK Then
+                    If iRtn <> Com01Def.Com01Err.Ok Then
                         Exit Sub
                     End If
 
@@ -261,7 +261,7 @@ Case_Else:
                     ' shows the message, and any other non-OK result is ignored.
                     iRtn = Read_D07_JYU_BD(JyuMei.JDATA_NO, JyuMei.JMEI_SEQ, Me.m_JyuMei, sNoData)
 
-                    If iRtn = ProcessResult.OK Then
+                    If iRtn = Com01Def.Com01Err.Ok Then
                         With Me.m_JyuMei
                             Me.txtJyuNo.Text = .Hd_JYU_NO
                             Me.txtJyuNo.Modified = False
@@ -354,13 +354,13 @@ Case_Else:
                 Dim sTmp As String = ""
                 FK01.FK01_FncToTopGamen(Me.Handle, sTmp)
 
-                If iRtn <> ProcessResult.OK Then
+                If iRtn <> Com01Def.Com01Err.Ok Then
                     Exit Sub
                 End If
 
                 iRtn = Read_D07_JYU_BD(JyuMei.JDATA_NO, JyuMei.JMEI_SEQ, Me.m_JyuMei, sNoData)
 
-                If iRtn = ProcessResult.OK Then
+                If iRtn = Com01Def.Com01Err.Ok Then
                     ' Picking the same order line that is already linked leaves everything as is
                     ' and does not enable the update button.
                     If Me.m_Target.JDATA_NO = JyuMei.JDATA_NO And Me.m_Target.JMEI_SEQ = JyuMei.JMEI_SEQ Then
@@ -435,7 +435,7 @@ Case_Else:
                                        "", _
                                        "", "", 0, 0, 0, 2, -1, 0, 0)
 
-                If iRtn <> ProcessResult.OK Then Exit Sub
+                If iRtn <> Com01Def.Com01Err.Ok Then Exit Sub
 
                 With FK02.gusrFK02_Hin
                     Me.txtKanseihinCd.Text = .HIN_CD
@@ -471,7 +471,7 @@ Case_Enter:
                                        "", _
                                        "", "", 0, 0, 0, 2, -1, 0, 0)
 
-                If iRtn = ProcessResult.OK Then
+                If iRtn = Com01Def.Com01Err.Ok Then
 
                     With FK02.gusrFK02_Hin
                         Me.txtKanseihinCd.Text = .HIN_CD
@@ -502,7 +502,7 @@ Case_Else:
                 If FK02.FK02_Search_Hin(txtKanseihinCd.Text, _
                                         False, FK02.FK02Siyokbn.SiyoOn, _
                                         "", _
-                                        "", "", 0, 0, 0, 2, -1, 0, 0) = ProcessResult.OK Then
+                                        "", "", 0, 0, 0, 2, -1, 0, 0) = Com01Def.Com01Err.Ok Then
 
                     With FK02.gusrFK02_Hin
 
@@ -548,7 +548,7 @@ Case_Else:
 
                 If FK02.FK02_Search_Tanto(txtTanCd.Text, _
                                      True, FK02.FK02Siyokbn.SiyoOn, _
-                                     "", m_sKnskInitJigyouCd) = ProcessResult.OK Then
+                                     "", m_sKnskInitJigyouCd) = Com01Def.Com01Err.Ok Then
 
                     ' The update button is enabled only when the chosen code differs from the
                     ' current one, and never in the Add_2 stage.
@@ -589,7 +589,7 @@ Case_Else:
 
                 If FK02.FK02_Search_Tanto(Me.txtTanCd.Text, _
                                           False, FK02.FK02Siyokbn.SiyoOn, _
-                                          "", "") = ProcessResult.OK Then
+                                          "", "") = Com01Def.Com01Err.Ok Then
 
                     m_Tanto = FK02.gusrFK02_Tanto
 
@@ -760,7 +760,7 @@ Case_Else:
                 e.Handled = True
 
                 'F4:倉庫サーチ画面
-                If FK02.FK02_Search_Souko(txtSoukoCd.Text, True, FK02.FK02Siyokbn.SiyoOn, "") = ProcessResult.OK Then
+                If FK02.FK02_Search_Souko(txtSoukoCd.Text, True, FK02.FK02Siyokbn.SiyoOn, "") = Com01Def.Com01Err.Ok Then
                     ' The update button is enabled only when the chosen warehouse differs from the
                     ' current one, and never in the Add_2 stage.
                     If txtSoukoCd.Text <> FK02.gusrFK02_Souko.SOUKO_CD AndAlso Me.m_Mode <> MyMode.Add_2 Then Me.ChangeKosinBtnStateToCanUse()
@@ -792,7 +792,7 @@ Case_Else:
         If Me.txtSoukoCd.Modified Then
             If txtSoukoCd.Text <> "" Then
                 If FK02.FK02_Search_Souko(txtSoukoCd.Text, _
-                                           False, FK02.FK02Siyokbn.SiyoOn, "") = ProcessResult.OK Then
+                                           False, FK02.FK02Siyokbn.SiyoOn, "") = Com01Def.Com01Err.Ok Then
                     With FK02.gusrFK02_Souko
                         Me.txtSoukoCd.Text = .SOUKO_CD
                         Me.lblSoukoRm.Text = .SOUKO_RM

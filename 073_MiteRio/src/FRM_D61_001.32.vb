@@ -67,19 +67,19 @@ Partial Public Class FRM_D61_001
             'レコードが複数存在する場合は、表示---------------------------------------------
 
             '出庫倉庫   'ADD 2022/04/06
-            Dim strInSoCd = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(m_fld.SOUKO_CD).Dan, m_SpdInfo.Fld(m_fld.SOUKO_CD).Retu)
+            Dim strInSoCd = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.Z_SOUKO_CD).Dan, m_SpdInfo.Fld(fldId.Z_SOUKO_CD).Retu)
             '品番
-            Dim strINhinCd = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(m_fld.HIN_CD).Dan, m_SpdInfo.Fld(m_fld.HIN_CD).Retu)
+            Dim strINhinCd = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.HIN_CD).Dan, m_SpdInfo.Fld(fldId.HIN_CD).Retu)
 
             '検索条件
-            Dim decSUNPOU_1 As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(m_fld.SUNPOU_1).Dan, m_SpdInfo.Fld(m_fld.SUNPOU_1).Retu)
-            Dim decSUNPOU_2 As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(m_fld.SUNPOU_2).Dan, m_SpdInfo.Fld(m_fld.SUNPOU_2).Retu)
-            Dim decSUNPOU_3 As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(m_fld.SUNPOU_3).Dan, m_SpdInfo.Fld(m_fld.SUNPOU_3).Retu)
-            Dim decSUNPOU_4 As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(m_fld.SUNPOU_4).Dan, m_SpdInfo.Fld(m_fld.SUNPOU_4).Retu)
+            Dim decSUNPOU_1 As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.Z_SUNPOU_1).Dan, m_SpdInfo.Fld(fldId.Z_SUNPOU_1).Retu)
+            Dim decSUNPOU_2 As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.Z_SUNPOU_2).Dan, m_SpdInfo.Fld(fldId.Z_SUNPOU_2).Retu)
+            Dim decSUNPOU_3 As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.Z_SUNPOU_3).Dan, m_SpdInfo.Fld(fldId.Z_SUNPOU_3).Retu)
+            Dim decSUNPOU_4 As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.Z_SUNPOU_4).Dan, m_SpdInfo.Fld(fldId.Z_SUNPOU_4).Retu)
 
             '単位重量系 'ADD 2019/06/03
-            wrwKeisiki = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(m_fld.JYU_RYO_KEISIKI_FL).Dan, m_SpdInfo.Fld(m_fld.JYU_RYO_KEISIKI_FL).Retu), FKDef.genmJurKeiFl)    ' 重量計算ﾌﾗｸﾞ
-            wdecTani_Jur = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(m_fld.TANI_JUR).Dan, m_SpdInfo.Fld(m_fld.TANI_JUR).Retu)
+            wrwKeisiki = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.Kei_JUR_KEI_FL).Dan, m_SpdInfo.Fld(fldId.Kei_JUR_KEI_FL).Retu), FKDef.genmJurKeiFl)    ' 重量計算ﾌﾗｸﾞ
+            wdecTani_Jur = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.Z_TANI_JUR).Dan, m_SpdInfo.Fld(fldId.Z_TANI_JUR).Retu)
 
 
             wSQL.Length = 0

@@ -27,7 +27,7 @@ Partial Public Class FRM_D61_001
 
             '単位重量更新判定
             If IsNumeric(lblLotRenban.Text) = False OrElse _
-               CInt(lblLotRenban.Text) <= gKotei_LotRenban Then
+               CInt(lblLotRenban.Text) <= 0 Then
             End If
 
             Dim sngTaniJur As Decimal
@@ -410,7 +410,7 @@ Partial Public Class FRM_D61_001
                                 txtEditorStr_Nm.Modified = False
 
 
-                                Call CellUpdateFromEditor(pActiveControl:=Nothing)
+                                Call CellUpdateFromEditor(PI_NewFocusCtl:=Nothing)
 
                                 txtEditorStr_Cd.Modified = False
 
@@ -435,7 +435,7 @@ Partial Public Class FRM_D61_001
 
                                 txtEditorStr_Cd.Text = m_MeisaiInput_LotNo.LOT_NO
                                 txtEditorStr_Cd.Modified = True
-                                Call CellUpdateFromEditor(pActiveControl:=Nothing)
+                                Call CellUpdateFromEditor(PI_NewFocusCtl:=Nothing)
                                 txtEditorStr_Cd.Modified = False
 
 
@@ -457,7 +457,7 @@ Partial Public Class FRM_D61_001
                                 txtEditorStr_Cd.Text = gusrFK02_Hin.HIN_CD
                                 txtEditorStr_Cd.Modified = True
 
-                                Call CellUpdateFromEditor(pActiveControl:=Nothing)
+                                Call CellUpdateFromEditor(PI_NewFocusCtl:=Nothing)
 
                                 txtEditorStr_Cd.Modified = False
 
@@ -481,7 +481,7 @@ Partial Public Class FRM_D61_001
 
                             txtEditorStr_Cd.Modified = True
 
-                            Call CellUpdateFromEditor(pActiveControl:=Nothing)
+                            Call CellUpdateFromEditor(PI_NewFocusCtl:=Nothing)
 
                             txtEditorStr_Cd.Modified = False
 
@@ -504,7 +504,7 @@ Partial Public Class FRM_D61_001
                                     txtEditorStr_Cd.Text = gusrFK02_Hin.HIN_CD
                                     txtEditorStr_Cd.Modified = True
 
-                                    Call CellUpdateFromEditor(pActiveControl:=Nothing)
+                                    Call CellUpdateFromEditor(PI_NewFocusCtl:=Nothing)
 
                                     txtEditorStr_Cd.Modified = False
 
@@ -530,7 +530,7 @@ Partial Public Class FRM_D61_001
                                     txtEditorStr_Cd.Text = gusrFK02_Hin.HIN_CD
                                     txtEditorStr_Cd.Modified = True
 
-                                    Call CellUpdateFromEditor(pActiveControl:=Nothing)
+                                    Call CellUpdateFromEditor(PI_NewFocusCtl:=Nothing)
 
                                     txtEditorStr_Cd.Modified = False
 

@@ -90,7 +90,7 @@ Partial Public Class FRM_D61_001
                             ' editor text, because this editor shows the name (RM). It uses the
                             ' business CD held at startup, while the warehouse search uses
                             ' m_Tanto.JIGYOU_CD.
-                            sHanyouCd = SpdComm.GetCellValue_String(spd1_Main, nCurDan + m_SpdInfo.Fld(FK13_SEIHIN.SPD_COL_IDX_MEISAI.TF_SIRSK_CD).Dan, m_SpdInfo.Fld(FK13_SEIHIN.SPD_COL_IDX_MEISAI.TF_SIRSK_CD).Retu)
+                            sHanyouCd = SpdComm.GetCellValue_String(spd1_Main, nCurDan + m_SpdInfo.Fld(fldId.SIRSK_CD).Dan, m_SpdInfo.Fld(fldId.SIRSK_CD).Retu)
                             If FK02.FK02_Search_Sirsk(sHanyouCd, True, FK02.FK02Siyokbn.SiyoOn, m_sKnskInitJigyouCd) = 0 Then
                                 m_MeisaiInput_Sirsk = FK02.gusrFK02_Sirsk
                                 With txtEditorStr_Nm
@@ -127,7 +127,7 @@ Partial Public Class FRM_D61_001
                         Case 44
                             '出荷先CD
                             e.Handled = True
-                            sHanyouCd = SpdComm.GetCellValue_String(spd1_Main, nCurDan + m_SpdInfo.Fld(FK13_SEIHIN.SPD_COL_IDX_MEISAI.TF_SIRSK_CD).Dan, m_SpdInfo.Fld(FK13_SEIHIN.SPD_COL_IDX_MEISAI.TF_SIRSK_CD).Retu)
+                            sHanyouCd = SpdComm.GetCellValue_String(spd1_Main, nCurDan + m_SpdInfo.Fld(fldId.SIRSK_CD).Dan, m_SpdInfo.Fld(fldId.SIRSK_CD).Retu)
                             If FK02.FK02_Search_Sirsk(sHanyouCd, True, FK02.FK02Siyokbn.SiyoOn, m_sKnskInitJigyouCd) = 0 Then
                                 m_MeisaiInput_Sirsk = FK02.gusrFK02_Sirsk
                                 With txtEditorStr_Nm
@@ -184,7 +184,7 @@ Partial Public Class FRM_D61_001
                                 ' The same field in the previous record sits at nCurDan - DanSuu +
                                 ' Dan. For example, with DanSuu = 3, nCurDan = 6 and Dan = 1, that
                                 ' is row 4.
-                                sEdaban = SpdComm.GetCellValue_String(spd1_Main, nCurDan - m_SpdInfo.DanSuu + m_SpdInfo.Fld(FK13_SEIHIN.SPD_COL_IDX_MEISAI.TF_KNSK_CD).Dan, m_SpdInfo.Fld(FK13_SEIHIN.SPD_COL_IDX_MEISAI.TF_KNSK_CD).Retu)
+                                sEdaban = SpdComm.GetCellValue_String(spd1_Main, nCurDan - m_SpdInfo.DanSuu + m_SpdInfo.Fld(fldId.HIN_NM1).Dan, m_SpdInfo.Fld(fldId.HIN_NM1).Retu)
                                 With txtEditorStr_Nm
                                     .Text = sEdaban
                                     .Modified = True
@@ -193,7 +193,7 @@ Partial Public Class FRM_D61_001
                                 txtEditorStr_Nm.Modified = False
                             Case 43                       '配送先（直前行コピー)
                                 e.Handled = True
-                                sEdaban = SpdComm.GetCellValue_String(spd1_Main, nCurDan - m_SpdInfo.DanSuu + m_SpdInfo.Fld(FK13_SEIHIN.SPD_COL_IDX_MEISAI.TF_HSSK).Dan, m_SpdInfo.Fld(FK13_SEIHIN.SPD_COL_IDX_MEISAI.TF_HSSK).Retu)
+                                sEdaban = SpdComm.GetCellValue_String(spd1_Main, nCurDan - m_SpdInfo.DanSuu + m_SpdInfo.Fld(fldId.BIKOU).Dan, m_SpdInfo.Fld(fldId.BIKOU).Retu)
                                 With txtEditorStr_Nm
                                     .Text = sEdaban
                                     .Modified = True
@@ -210,8 +210,8 @@ Partial Public Class FRM_D61_001
                                     ' Both CD and RM come from the previous record so
                                     ' m_MeisaiInput_Sirsk stays complete, but the editor only
                                     ' receives RM.
-                                    .SIRSK_CD = SpdComm.GetCellValue_String(spd1_Main, nCurDan - m_SpdInfo.DanSuu + m_SpdInfo.Fld(FK13_SEIHIN.SPD_COL_IDX_MEISAI.TF_SIRSK_CD).Dan, m_SpdInfo.Fld(FK13_SEIHIN.SPD_COL_IDX_MEISAI.TF_SIRSK_CD).Retu)
-                                    .SIRSK_RM = SpdComm.GetCellValue_String(spd1_Main, nCurDan - m_SpdInfo.DanSuu + m_SpdInfo.Fld(FK13_SEIHIN.SPD_COL_IDX_MEISAI.TF_SIRSK_RM).Dan, m_SpdInfo.Fld(FK13_SEIHIN.SPD_COL_IDX_MEISAI.TF_SIRSK_RM).Retu)
+                                    .SIRSK_CD = SpdComm.GetCellValue_String(spd1_Main, nCurDan - m_SpdInfo.DanSuu + m_SpdInfo.Fld(fldId.SIRSK_CD).Dan, m_SpdInfo.Fld(fldId.SIRSK_CD).Retu)
+                                    .SIRSK_RM = SpdComm.GetCellValue_String(spd1_Main, nCurDan - m_SpdInfo.DanSuu + m_SpdInfo.Fld(fldId.SIRSK_RM).Dan, m_SpdInfo.Fld(fldId.SIRSK_RM).Retu)
                                 End With
                                 '画面にデータをセット
                                 With txtEditorStr_Nm
@@ -349,11 +349,11 @@ Partial Public Class FRM_D61_001
         With e
             SpdComm2.GetSpdFldIdx(m_SpdInfo, .Row, .Column, nFldNo, nFld)
             Select Case nFldNo
-                Case FRM_D61_001.SPD_COL_IDX_MEISAI.Chk
+                Case fldId.DelChk
                     SpdInput_On_DelChk(nFld)
                     Call ChangeKosinBtnStateToCanUse()
 
-                Case FRM_D61_001.SPD_COL_IDX_MEISAI.SKM
+                Case fldId.CHECK_MK
                     Call ChangeKosinBtnStateToCanUse()
 
                     Call ChangeKosinBtnStateToCanUse()
@@ -480,14 +480,14 @@ Partial Public Class FRM_D61_001
             ' copied to rows 4–5.
             CType(spd1.ActiveSheet.Models.Data, FarPoint.Win.Spread.Model.DefaultSheetDataModel).Copy(nCurDan - m_SpdInfo.DanSuu, -1, nCurDan, -1, m_SpdInfo.DanSuu, -1)
             '追加行のデータをクリアして初期設定
-            With m_SpdInfo.Fld(FRM_D61_001.SPD_COL_IDX_MEISAI.VIEW4KETAHYOJI)
+            With m_SpdInfo.Fld(fldId.MEI_SEQ)
                 ' Set after the copy so the copied record does not keep the source's
                 ' VIEW4KETAHYOJI value.
                 SpdComm.SetCellValue_Integer(spd1_Main, nCurDan + .Dan, .Retu, 0, False)
             End With
             HideEditor(True)            ' エディタを隠す
             '1列目の開始行にカーソル移動
-            With m_SpdInfo.Fld(FRM_D61_001.SPD_COL_IDX_MEISAI.SEK)
+            With m_SpdInfo.Fld(fldId.HIN_CD)
                 ShowEditor(nCurDan + .Dan, .Retu, True, False)
             End With
             '複写元のCELLの状態をﾀｳｯﾁするように設定
@@ -520,7 +520,7 @@ Partial Public Class FRM_D61_001
             SpdReNumber()
             '挿入したので「日付」をCell移動する
             HideEditor(True)
-            With m_SpdInfo.Fld(FRM_D61_001.SPD_COL_IDX_MEISAI.SEK)
+            With m_SpdInfo.Fld(fldId.HIN_CD)
                 ShowEditor(nCurDan + .Dan, .Retu, True, False)
             End With
 

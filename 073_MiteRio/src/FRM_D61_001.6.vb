@@ -258,7 +258,7 @@ Partial Public Class FRM_D61_001
 
             ' The loop indexes Fld directly by enum value, so the order of fldId fixes which slot
             ' each displayed field uses.
-            For I = 0 To fldId.chkAuto ' 行ヘッダー部項目
+            For I = 0 To fldId.CHECK_MK ' 行ヘッダー部項目
 
 
                 With m_SpdInfo.Fld(I)
@@ -269,13 +269,13 @@ Partial Public Class FRM_D61_001
                     .Nm = CType(I, fldId).ToString
                     .IsDisp = True
                     .IsSkip = False
-                    ' New rows are locked by default. Only TXT_CCd, TXT_JyuinSname, TXT_CCdDan5
-                    ' and chkAuto turn editing back on.
+                    ' New rows are locked by default. Only LOT_NO, HIN_CD, BIKOU
+                    ' and CHECK_MK turn editing back on.
                     .CanEditAsNewRow = False
 
                     Select Case I
 
-                        Case fldId.ChkDel
+                        Case fldId.DelChk
                             .Retu = 0
                             .Dan = 0
                             ' The delete check box spans all four rows of a record and is marked
@@ -285,20 +285,20 @@ Partial Public Class FRM_D61_001
                             .CellStyleNm = C_STYLENAME_CHK
                             .ValueAsNewRow = False
 
-                        Case fldId.TXT_CCd
+                        Case fldId.LOT_NO
                             .Retu = 1
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
                             .CanEditAsNewRow = True
 
-                        Case fldId.TXT_CCdDan4
+                        Case fldId.LOT_RENBAN
                             .Retu = 1
                             .Dan = 3
                             .CellStyleNm = C_STYLENAME_TEXT_RIGHT
                             .ValueAsNewRow = ""
 
-                        Case fldId.TXT_JyuinSname
+                        Case fldId.HIN_CD
                             .Retu = 2
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
@@ -307,255 +307,255 @@ Partial Public Class FRM_D61_001
 
                         ' Spans columns 3–4 in row 3, under the fields at Retu 3 and 4 in rows
                         ' 0–2.
-                        Case fldId.TXT_JyuinSname_Brk
+                        Case fldId.HIN_NM1
                             .Retu = 3
                             .Dan = 3
                             .ColSpan = 2
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.TXT_ChukiMemo
+                        Case fldId.KIKAKU
                             .Retu = 2
                             .Dan = 3
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.TXT_1stSeiHizuke
+                        Case fldId.Z_SOUKO_CD
                             .Retu = 3
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.TXT_0SuHzke
+                        Case fldId.K_SOUKO_CD
                             .Retu = 3
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.TXT_0TeamCd
+                        Case fldId.N_SOUKO_CD
                             .Retu = 3
                             .Dan = 2
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.TXT_NouKigenDate
+                        Case fldId.Z_SOUKO_RM
                             .Retu = 4
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.TXT_0KigensiTime
+                        Case fldId.K_SOUKO_RM
                             .Retu = 4
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.TXT_0NouzeiTime
+                        Case fldId.N_SOUKO_RM
                             .Retu = 4
                             .Dan = 2
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.NUM_1stSeiSuGuk
+                        Case fldId.Z_SUNPOU_1
                             .Retu = 5
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_SUNPOU
                             .ValueAsNewRow = 0
 
-                        Case fldId.NUM_0SuSuGuk
+                        Case fldId.K_SUNPOU_1
                             .Retu = 5
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_SUNPOU
                             .ValueAsNewRow = 0
 
-                        Case fldId.NUM_0nouSuGuk
+                        Case fldId.N_SUNPOU_1
                             .Retu = 5
                             .Dan = 2
                             .CellStyleNm = C_STYLENAME_SUNPOU
                             .ValueAsNewRow = 0
 
-                        Case fldId.NUM_1stSeiSunCyo
+                        Case fldId.Z_SUNPOU_2
                             .Retu = 6
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_SUNPOU
                             .ValueAsNewRow = 0
 
-                        Case fldId.NUM_0SuSunCyo
+                        Case fldId.K_SUNPOU_2
                             .Retu = 6
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_SUNPOU
                             .ValueAsNewRow = 0
 
-                        Case fldId.NUM_0nouSunCyo
+                        Case fldId.N_SUNPOU_2
                             .Retu = 6
                             .Dan = 2
                             .CellStyleNm = C_STYLENAME_SUNPOU
                             .ValueAsNewRow = 0
 
-                        Case fldId.NUM_1stSeiSHaba
+                        Case fldId.Z_SUNPOU_3
                             .Retu = 7
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_SUNPOU
                             .ValueAsNewRow = 0
 
-                        Case fldId.NUM_0SuSHaba
+                        Case fldId.K_SUNPOU_3
                             .Retu = 7
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_SUNPOU
                             .ValueAsNewRow = 0
 
-                        Case fldId.NUM_0nouSHaba
+                        Case fldId.N_SUNPOU_3
                             .Retu = 7
                             .Dan = 2
                             .CellStyleNm = C_STYLENAME_SUNPOU
                             .ValueAsNewRow = 0
 
-                        Case fldId.NUM_1stSeiSatu
+                        Case fldId.Z_SUNPOU_4
                             .Retu = 8
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_SUNPOU
                             .ValueAsNewRow = 0
 
-                        Case fldId.NUM_0SuSatu
+                        Case fldId.K_SUNPOU_4
                             .Retu = 8
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_SUNPOU
                             .ValueAsNewRow = 0
 
-                        Case fldId.NUM_0nouSatu
+                        Case fldId.N_SUNPOU_4
                             .Retu = 8
                             .Dan = 2
                             .CellStyleNm = C_STYLENAME_SUNPOU
                             .ValueAsNewRow = 0
 
-                        Case fldId.NUM_1stSeiTaniJur
+                        Case fldId.Z_TANI_JUR
                             .Retu = 9
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TANIJUR
                             .ValueAsNewRow = 0D
 
-                        Case fldId.NUM_0SuTaniJur
+                        Case fldId.K_TANI_JUR
                             .Retu = 9
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TANIJUR
                             .ValueAsNewRow = 0D
 
-                        Case fldId.NUM_0nouTaniJur
+                        Case fldId.N_TANI_JUR
                             .Retu = 9
                             .Dan = 2
                             .CellStyleNm = C_STYLENAME_TANIJUR
                             .ValueAsNewRow = 0D
 
                         ' Column 10 has a field only in row 0. Rows 1 and 2 there get no field,
-                        ' and row 3 starts TXT_CCdDan14, which spans columns 10–11.
-                        Case fldId.NUM_1stSeiSur
+                        ' and row 3 starts TANI_NM, which spans columns 10–11.
+                        Case fldId.K_KOUSEI_INSU
                             .Retu = 10
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_SUR
                             .ValueAsNewRow = 0D
 
-                        Case fldId.NUM_0SuSur
+                        Case fldId.Z_INSU
                             .Retu = 11
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_SUR
                             .ValueAsNewRow = 0D
 
-                        Case fldId.NUM_0SuSurDan2
+                        Case fldId.K_INSU
                             .Retu = 11
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_SUR
                             .ValueAsNewRow = 0D
 
-                        Case fldId.NUM_0nouSur
+                        Case fldId.N_INSU
                             .Retu = 11
                             .Dan = 2
                             .CellStyleNm = C_STYLENAME_SUR
                             .ValueAsNewRow = 0D
 
                         ' The three weight fields span columns 12–14 in rows 0–2. Row 3 of those
-                        ' columns holds txtGokeiSITeikei, txtMemo and chkAuto, one per column.
-                        Case fldId.NUM_1stSeiJur
+                        ' columns holds HIN_SYU_RM (12) and CHECK_MK (14).
+                        Case fldId.Z_JUR
                             .Retu = 12
                             .Dan = 0
                             .ColSpan = 3
                             .CellStyleNm = C_STYLENAME_JUR
                             .ValueAsNewRow = 0D
 
-                        Case fldId.NUM_0SuJur
+                        Case fldId.K_JUR
                             .Retu = 12
                             .Dan = 1
                             .ColSpan = 3
                             .CellStyleNm = C_STYLENAME_JUR
                             .ValueAsNewRow = 0D
 
-                        Case fldId.NUM_0nouJur
+                        Case fldId.N_JUR
                             .Retu = 12
                             .Dan = 2
                             .ColSpan = 3
                             .CellStyleNm = C_STYLENAME_JUR
                             .ValueAsNewRow = 0D
 
-                        Case fldId.TXT_KeyWord
+                        Case fldId.Z_G_TANKA_KBN
                             .Retu = 15
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT_MID
                             .ValueAsNewRow = ""
 
-                        Case fldId.TXT_KeyWordDan2
+                        Case fldId.K_G_TANKA_KBN
                             .Retu = 15
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT_MID
                             .ValueAsNewRow = ""
 
-                        Case fldId.TXT_KeyWordDan3
+                        Case fldId.N_G_TANKA_KBN
                             .Retu = 15
                             .Dan = 2
                             .CellStyleNm = C_STYLENAME_TEXT_MID
                             .ValueAsNewRow = ""
 
-                        Case fldId.NUM_1stSeiTanka
+                        Case fldId.Z_TANKA
                             .Retu = 16
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TANKA
                             .ValueAsNewRow = 0D
 
-                        Case fldId.NUM_0SuTanka
+                        Case fldId.K_TANKA
                             .Retu = 16
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TANKA
                             .ValueAsNewRow = 0D
 
-                        Case fldId.NUM_0nouTanka
+                        Case fldId.N_TANKA
                             .Retu = 16
                             .Dan = 2
                             .CellStyleNm = C_STYLENAME_TANKA
                             .ValueAsNewRow = 0D
 
-                        Case fldId.NUM_1stSeiKin
+                        Case fldId.Z_KIN
                             .Retu = 17
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_KIN
                             .ValueAsNewRow = 0D
 
-                        Case fldId.NUM_0SuKin
+                        Case fldId.K_KIN
                             .Retu = 17
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_KIN
                             .ValueAsNewRow = 0D
 
-                        Case fldId.NUM_0nouKin
+                        Case fldId.N_KIN
                             .Retu = 17
                             .Dan = 2
                             .CellStyleNm = C_STYLENAME_KIN
                             .ValueAsNewRow = 0D
 
-                        Case fldId.TXT_CCdDan5
+                        Case fldId.BIKOU
                             .Retu = 5
                             .Dan = 3
                             ' The row-3 field at column 5 covers columns 5–6 when gunyUSE_SUNPOU_3
-                            ' is Hyoji, otherwise columns 5–7. TXT_Memo starts at column 8, so
+                            ' is Ari, otherwise columns 5–7. SIRSK_RM starts at column 8, so
                             ' even the wider span ends just before it.
-                            If gunyUSE_SUNPOU_3 = U_SUNPOU_CTL.Hyoji Then
+                            If gunyUSE_SUNPOU_3 = FKDef.genmKyokaKbn.Ari Then
                                 .ColSpan = 2
                             Else
                                 .ColSpan = 3
@@ -565,33 +565,27 @@ Partial Public Class FRM_D61_001
                             .ValueAsNewRow = ""
                             .CanEditAsNewRow = True
 
-                        Case fldId.TXT_Memo
+                        Case fldId.SIRSK_RM
                             .Retu = 8
                             .Dan = 3
                             .ColSpan = 2
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.TXT_CCdDan14
+                        Case fldId.TANI_NM
                             .Retu = 10
                             .Dan = 3
                             .ColSpan = 2
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.txtGokeiSITeikei
+                        Case fldId.HIN_SYU_RM
                             .Retu = 12
                             .Dan = 3
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.txtMemo
-                            .Retu = 13
-                            .Dan = 3
-                            .CellStyleNm = C_STYLENAME_TEXT
-                            .ValueAsNewRow = ""
-
-                        Case fldId.chkAuto
+                        Case fldId.CHECK_MK
                             .Retu = 14
                             .Dan = 3
                             .CellStyleNm = C_STYLENAME_CHK
@@ -599,7 +593,7 @@ Partial Public Class FRM_D61_001
                             .CanEditAsNewRow = True
 
 
-                        ' Any value from 0 to chkAuto without its own case stops the layout here.
+                        ' Any value from 0 to CHECK_MK without its own case stops the layout here.
                         ' The function then returns -255 with this message, so a fldId member
                         ' added in this range needs a matching case.
                         Case Else
@@ -627,9 +621,9 @@ Partial Public Class FRM_D61_001
             ' column past the displayed area. cntDan starts at -1, so the first field lands in row
             ' 0. The fifth field wraps to row 0 of the next column. With ColCnt_Dsp = 18, fields
             ' 1–4 go to column 18 and fields 5–8 to column 19. The loop walks every fldId value
-            ' from NoukiDetail_Delflg to NoukiDetail_send_upd_cnt, so those members must stay
+            ' from MEI_SEQ to Kei_JUR_KEI_FL, so those members must stay
             ' contiguous and each needs a case below.
-            For I = fldId.NoukiDetail_Delflg To fldId.NoukiDetail_send_upd_cnt
+            For I = fldId.MEI_SEQ To fldId.Kei_JUR_KEI_FL
                 cntDan = cntDan + 1
                 If cntDan > 3 Then
                     cntDan = 0
@@ -651,98 +645,98 @@ Partial Public Class FRM_D61_001
 
                     Select Case I
 
-                        Case fldId.NoukiDetail_Delflg
+                        Case fldId.MEI_SEQ
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = 0
 
-                        Case fldId.NoukiDetail_GamenID_BF
+                        Case fldId.HIN_SYU_CD
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.NoukiDetail_GamenID_AF
+                        Case fldId.HIN_SYU_BNR
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.NoukiDetail_jyutyu_no
+                        Case fldId.SIRSK_CD
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.NoukiDetail_jyutyu_ser
+                        Case fldId.Hin_JIGYOU_CD
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.NoukiDetail_plan_flg
+                        Case fldId.Hin_ZAIKO_YOUHI
                             .CellStyleNm = C_STYLENAME_INTEGER
                             ' New-row defaults come from the FKDef enumerations. Changing them
                             ' changes what a freshly added record carries.
                             .ValueAsNewRow = FKDef.genmZaikoYouhi.NotNeed
 
-                        Case fldId.NoukiDetail_costing_kbn
+                        Case fldId.Hin_GENKA_HOU
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = FKDef.genmGenkaHou.StandardCost
 
-                        Case fldId.NoukiDetail_sur_kanri_kbn
+                        Case fldId.Hin_SUR_KANRI_KBN
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = FKDef.genmSurKanriKbn.KanriSur
 
-                        Case fldId.NoukiDetail_kng_hsu_fl
+                        Case fldId.Hin_KNG_HSU_FL
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = FKDef.genmKngHsuFl.Down
 
-                        Case fldId.NoukiDetail_yotei_sur_plan_flg
+                        Case fldId.Hin_YOTEI_SUR_YOUHI
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = FKDef.genmYoteiSurYouhi.NotNeed
 
-                        Case fldId.NoukiDetail_yotei_sur
+                        Case fldId.Hin_YOTEI_SUR
                             .CellStyleNm = C_STYLENAME_SUR
                             .ValueAsNewRow = 0D
 
-                        Case fldId.NoukiDetail_kettei_tanka
+                        Case fldId.SurGenTnk_Standard
                             .CellStyleNm = C_STYLENAME_TANKA
                             .ValueAsNewRow = 0D
 
-                        Case fldId.NoukiDetail_midasi_tanka
+                        Case fldId.JurGenTnk_Standard
                             .CellStyleNm = C_STYLENAME_TANKA
                             .ValueAsNewRow = 0D
 
-                        Case fldId.NoukiDetail_yotei_genkin_tanka
+                        Case fldId.SurZaikoTnk
                             .CellStyleNm = C_STYLENAME_TANKA
                             .ValueAsNewRow = 0D
 
-                        Case fldId.NoukiDetail_zisseki_genkin_tanka
+                        Case fldId.JurZaikoTnk
                             .CellStyleNm = C_STYLENAME_TANKA
                             .ValueAsNewRow = 0D
 
-                        Case fldId.NoukiDetail_lot_flg
+                        Case fldId.Hin_LOT_FL
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = FKDef.genmLotFl.Normal
 
-                        Case fldId.NoukiDetail_hijyu_num
+                        Case fldId.Kou_HIJYU
                             .CellStyleNm = C_STYLENAME_HIJYU
                             .ValueAsNewRow = 0D
 
-                        Case fldId.NoukiDetail_metuke_num
+                        Case fldId.Hyo_METUKE
                             .CellStyleNm = C_STYLENAME_METUKE
                             .ValueAsNewRow = 0D
 
-                        Case fldId.NoukiDetail_jyutyu_hasu_fl
+                        Case fldId.Hin_JUR_HSU_FL
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = FKDef.genmJurHsuFl.MarumeJis
 
-                        Case fldId.NoukiDetail_jis_kaisi_datetime
+                        Case fldId.Hin_KOUSYU_CD
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.NoukiDetail_jis_syuryou_datetime
+                        Case fldId.Hin_KEIJOU_CD
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.NoukiDetail_send_upd_cnt
+                        Case fldId.Kei_JUR_KEI_FL
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = 0
 
-                        ' Same rule for the hidden range: a member between NoukiDetail_Delflg and
-                        ' NoukiDetail_send_upd_cnt with no case aborts the layout.
+                        ' Same rule for the hidden range: a member between MEI_SEQ and
+                        ' Kei_JUR_KEI_FL with no case aborts the layout.
                         Case Else
                             PO_ErrMsg = "スプレッド項目情報の設定ロジックに不具合がありました。（→ " & THIS_FUNCTION_NAME & "）" & vbNewLine & _
                                         "fldId列挙体の定義内容とSetSpdFldInfo関数の内部ロジックとの間で不整合が生じています。"

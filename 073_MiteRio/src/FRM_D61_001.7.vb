@@ -76,7 +76,7 @@ Partial Public Class FRM_D61_001
                 txtSunpou_3.Visible = False
             End If
 
-            intRtn = FSts.CONTINUE
+            intRtn = FUNCTION_NORMAL_CODE
 
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
@@ -93,7 +93,7 @@ Partial Public Class FRM_D61_001
     ''' <summary>
     ''' Applies slip-function settings: renames the plan column header, hides the warehouse columns
     ''' unless warehouse use is on, and hides row-description panels for disabled input rows.
-    ''' Returns FSts.CONTINUE, or -255 on failure.
+    ''' Returns FUNCTION_NORMAL_CODE, or -255 on failure.
     ''' </summary>
     Private Function DispSetting_By_DenpyoKinou(ByRef PO_ErrMsg As String) As Integer
 
@@ -132,7 +132,7 @@ Partial Public Class FRM_D61_001
             If Not gkinoPRD_INPUT_KOU_ROW Then pnlGyouSetumei_Kousei.Visible = False
             If Not gkinoPRD_INPUT_NYU_ROW Then pnlGyouSetumei_Nyuko.Visible = False
 
-            intRtn = FSts.CONTINUE
+            intRtn = FUNCTION_NORMAL_CODE
 
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
@@ -189,7 +189,7 @@ Partial Public Class FRM_D61_001
                 ' defaults and the call still succeeds. Any other failure returns -255 with a
                 ' message. Exit Try still runs the Finally block.
                 If stcErr = Com01Def.Com01Err.Inv Then
-                    intRtn = FSts.CONTINUE
+                    intRtn = FUNCTION_NORMAL_CODE
                 Else
                     PO_ErrMsg = "項目スキップテーブルの読み込みに失敗しました。"
                 End If
@@ -389,7 +389,7 @@ Partial Public Class FRM_D61_001
                 End With
             End If
 
-            intRtn = FSts.CONTINUE
+            intRtn = FUNCTION_NORMAL_CODE
 
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
@@ -473,7 +473,7 @@ Partial Public Class FRM_D61_001
             ' 37 = 107. With no visible panel, the group shrinks to 37.
             grpHd.Height = intPanelBottom + 37
 
-            intRtn = FSts.CONTINUE
+            intRtn = FUNCTION_NORMAL_CODE
 
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)

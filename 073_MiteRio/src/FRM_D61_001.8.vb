@@ -31,7 +31,7 @@ Partial Public Class FRM_D61_001
 
         ' The result stays NG unless every step finishes, and on an exception the message goes to
         ' PO_ErrMsg.
-        SpdInitialize = pub_C_SYORI_NG
+        SpdInitialize = FUNCTION_UNDEF_ERR_CODE
 
         Try
             PO_ErrMsg = ""
@@ -106,7 +106,7 @@ Partial Public Class FRM_D61_001
             End With
             'スプレッドの初期設定-----------------------------------------------------------------
 
-            SpdInitialize = pub_C_SYORI_OK
+            SpdInitialize = FUNCTION_NORMAL_CODE
         Catch ex As System.Exception
             ' Frame 0 is this method, so the message names the class and procedure where the
             ' failure happened.
@@ -126,7 +126,7 @@ Partial Public Class FRM_D61_001
     '''-----------------------------------------------
     Private Function ChangeMenuEnabled(ByVal PI_Row As Integer, ByRef PO_ErrMsg As String) As Integer
 
-        ChangeMenuEnabled = pub_C_SYORI_NG
+        ChangeMenuEnabled = FUNCTION_UNDEF_ERR_CODE
 
         Try
 
@@ -203,7 +203,7 @@ Partial Public Class FRM_D61_001
                 mnuRowCopy.Enabled = False
             End If
 
-            ChangeMenuEnabled = pub_C_SYORI_OK
+            ChangeMenuEnabled = FUNCTION_NORMAL_CODE
 
         Catch ex As System.Exception
             Dim mySt As New StackTrace()

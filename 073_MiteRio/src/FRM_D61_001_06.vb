@@ -484,8 +484,8 @@ Partial Public Class FRM_D61_001 ' 生産伝票（指定）
                         .DenNo_To = txtDenNo.Text
                     End With
                     intRtn = m_clsPrd.GetDenpyoLst(tblDenpyo, PO_ErrMsg, True)
-                    ' D99Deleted here means no slip with this number, which is the normal case.
-                    If intRtn = D99Deleted Then
+                    ' Com01Def.RtnCode.RTN_INV here means no slip with this number, which is the normal case.
+                    If intRtn = Com01Def.RtnCode.RTN_INV Then
                         '該当伝票なし
                     ElseIf intRtn = 0 Then
                         ' Defaults to No, so pressing Enter does not create a duplicate slip
@@ -521,7 +521,7 @@ Partial Public Class FRM_D61_001 ' 生産伝票（指定）
                 intRtn = Read_D07_JYU_BD(m_Target.JDATA_NO, m_Target.JMEI_SEQ, m_JyuMei, PO_ErrMsg)
                 If intRtn <> 0 Then
                     PO_FocusCtl = txtJyuNo
-                    If intRtn = D99Deleted Then
+                    If intRtn = Com01Def.RtnCode.RTN_INV Then
                         PO_ErrMsg = "指定された受注明細は既に削除されています。"
                     End If
                     Exit Function
@@ -539,7 +539,7 @@ Partial Public Class FRM_D61_001 ' 生産伝票（指定）
             intRtn = FK02.FK02_Search_Hin(txtKanseihinCd.Text, False, FK02.FK02Siyokbn.SiyoOn, "", "", "", 0, 0, 0, 2, -1, 0, 0)
             If intRtn <> 0 Then
                 PO_FocusCtl = txtKanseihinCd
-                If intRtn = D99Deleted Then
+                If intRtn = Com01Def.RtnCode.RTN_INV Then
                     txtKanseihinCd.Text = ""
                     PO_FocusCtl = txtJyuNo
                     PO_ErrMsg = "対象の受注明細の商品コードは完成品として登録されていません。" '受注の商品は登録されていない可能性もある
@@ -605,7 +605,7 @@ Partial Public Class FRM_D61_001 ' 生産伝票（指定）
             intRtn = m_clsPrd.GetOneDenpyo(m_Target.DATA_NO, m_PrdOld, PO_ErrMsg, False, Nothing, Nothing)
             If intRtn <> 0 Then
                 PO_FocusCtl = txtDenNo
-                If intRtn = D99Deleted Then
+                If intRtn = Com01Def.RtnCode.RTN_INV Then
                     If PI_IsQuickEdit Then
                         PO_ErrMsg = "指定された生産伝票は既に削除されています。" _
                                     & vbCrLf & "（生産データヘッダ　データNo[" & m_Target.DATA_NO & "]）"
@@ -647,7 +647,7 @@ Partial Public Class FRM_D61_001 ' 生産伝票（指定）
                 'この生産伝票の完成品商品の存在をチェック
                 intRtn = FK02.FK02_Search_Hin(txtKanseihinCd.Text, False, FK02.FK02Siyokbn.SiyoOn, "", "", "", 0, 0, 0, 2, -1, 0, 0)
                 If intRtn <> 0 Then
-                    If intRtn = D99Deleted Then
+                    If intRtn = Com01Def.RtnCode.RTN_INV Then
                         ' An existing slip whose product master is gone is treated as a system
                         ' error.
                         PO_ErrMsg = "システムエラーです。" & vbCrLf &

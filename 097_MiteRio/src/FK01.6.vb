@@ -324,6 +324,10 @@ Partial Public Module FK01
                                 gunyUSE_IRISU_CASE = strUnyoVal
                             Case "USE_KENMEI"
                                 gunyUSE_KENMEI = strUnyoVal
+                            Case "USE_SCRAP_JUR"
+                                gunyUSE_SCRAP_JUR = CInt(Val(strUnyoVal))
+                            Case "SCRAP_JUR_GENTANKA"
+                                gunySCRAP_JUR_GENTANKA = CDec(Val(strUnyoVal))
                             Case "CHECK_GENKAWARE"
                                 gunyCHECK_GENKAWARE = strUnyoVal
                             Case "CHECK_ZAIKO"

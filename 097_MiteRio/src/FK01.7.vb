@@ -93,6 +93,7 @@ Partial Public Module FK01
             gkinoJYU_PRIORITY_YUKOZAIKO = False                       '受注伝票_有効在庫引当デフォルト UNYO_VAL 0:指定なし/1:あり
             gkinoJYU_USE_NOUKIMEISAI = False                          '受注伝票_納期明細を使用する UNYO_VAL 0:使用しない/1:使用する
             gkinoJYU_USE_LASTTANKA = False                            '受注伝票_最終単価を表示する UNYO_VAL 0:使用しない/1:使用する
+            gkinoJYU_USE_MITGENKA = False                             '受注伝票_見積の原価単価を使う UNYO_VAL 0:使用しない/1:使用する
             gkinoJYU_AUTO_TANKABOX = False                            '受注伝票_単価ボックスをリセットしない UNYO_VAL 0:使用しない/1:使用する
             gkinoJYU_USE_DOJIHTU = False                              '受注伝票_同時発注 UNYO_VAL 0:未使用/1:使用
             gkinoJYU_DISP_ARARI = False                               '受注伝票_粗利額表示 UNYO_VAL 0:表示しない/1:表示する       '20090221 Add
@@ -136,6 +137,8 @@ Partial Public Module FK01
             gkinoPRD_INPUT_KOU_ROW = False                            '生産伝票_工程行を入力する UNYO_VAL 0:使用しない/1:使用する
             gkinoPRD_INPUT_NYU_ROW = False                            '生産伝票_入庫行を入力する UNYO_VAL 0:使用しない/1:使用する
             gkinoPRD_PRIORITY_YUKOZAIKO = False                       '生産伝票_有効在庫引当デフォルト UNYO_VAL 0:指定なし/1:あり
+            gkinoMAC_USE_JYUNO = False : gkinoMAC_COPY_JYUGOTANTOU = False : gkinoMAC_COPY_JYUNOUNYUSAKI = False     '加工伝票
+            gkinoMAC_MAC_FL_DEFAULT_JISEKI = False : gkinoMAC_SCRAPKIN_GENKA_MINUS = False : gkinoMAC_SCRAPJUR_GENKA_PLUS = False
 
             '機能運用設定読み込み
             sSQL = ""
@@ -267,6 +270,7 @@ Partial Public Module FK01
                         Case "JYU_PRIORITY_YUKOZAIKO" :         gkinoJYU_PRIORITY_YUKOZAIKO = True                  '受注伝票_有効在庫引当デフォルト UNYO_VAL 0:指定なし/1:あり
                         Case "JYU_USE_NOUKIMEISAI" :            gkinoJYU_USE_NOUKIMEISAI = True                     '受注伝票_納期明細を使用する UNYO_VAL 0:使用しない/1:使用する
                         Case "JYU_USE_LASTTANKA" :              gkinoJYU_USE_LASTTANKA = True                       '受注伝票_最終単価を表示する UNYO_VAL 0:使用しない/1:使用する
+                        Case "JYU_USE_MITGENKA" :               gkinoJYU_USE_MITGENKA = True                        '受注伝票_見積の原価単価を使う
                         Case "JYU_AUTO_TANKABOX" :              gkinoJYU_AUTO_TANKABOX = True                       '受注伝票_単価ボックスをリセットしない UNYO_VAL 0:使用しない/1:使用する
                         Case "JYU_USE_DOJIHTU" :                gkinoJYU_USE_DOJIHTU = True                         '受注伝票_同時発注 UNYO_VAL 0:未使用/1:使用
                         ' Matched by key like the others; True only when the JYU_DISP_ARARI row
@@ -319,6 +323,13 @@ Partial Public Module FK01
                         Case "PRD_INPUT_KOU_ROW" :              gkinoPRD_INPUT_KOU_ROW = True                       '生産伝票_工程行を入力する UNYO_VAL 0:使用しない/1:使用する
                         Case "PRD_INPUT_NYU_ROW" :              gkinoPRD_INPUT_NYU_ROW = True                       '生産伝票_入庫行を入力する UNYO_VAL 0:使用しない/1:使用する
                         Case "PRD_PRIORITY_YUKOZAIKO" :         gkinoPRD_PRIORITY_YUKOZAIKO = True                  '生産伝票_有効在庫引当デフォルト UNYO_VAL 0:指定なし/1:あり
+                        '加工
+                        Case "MAC_USE_JYUNO" :                  gkinoMAC_USE_JYUNO = True
+                        Case "MAC_COPY_JYUGOTANTOU" :           gkinoMAC_COPY_JYUGOTANTOU = True
+                        Case "MAC_COPY_JYUNOUNYUSAKI" :         gkinoMAC_COPY_JYUNOUNYUSAKI = True
+                        Case "MAC_MAC_FL_DEFAULT_JISEKI" :      gkinoMAC_MAC_FL_DEFAULT_JISEKI = True
+                        Case "MAC_SCRAPKIN_GENKA_MINUS" :       gkinoMAC_SCRAPKIN_GENKA_MINUS = True
+                        Case "MAC_SCRAPJUR_GENKA_PLUS" :        gkinoMAC_SCRAPJUR_GENKA_PLUS = True
 
                     End Select
                     End With

@@ -986,6 +986,7 @@ Partial Public Module FK01
     Public gkinoJYU_USE_NOUKIMEISAI As Boolean
     Public gkinoJYU_USE_LASTTANKA As Boolean
     Public gkinoJYU_AUTO_TANKABOX As Boolean
+    Public gkinoJYU_USE_MITGENKA As Boolean                     '受注伝票_見積の原価単価を使う (D06 見積→受注)
     Public gkinoJYU_USE_DOJIHTU As Boolean
     Public gkinoJYU_DISP_ARARI As Boolean
     Public gkinoJYU_USE_SOKUDEN As Boolean      'Gp1 2008/03/11
@@ -1028,6 +1029,15 @@ Partial Public Module FK01
     '--入出庫(入庫)(NYUSYUKO)
     Public gkinoNYUSYUKO_USE_TEKIYOU As Boolean
     Public gkinoNYUSYUKO_USE_JYUNOMEISAI As Boolean
+    ' 加工伝票(D65)の機能設定 C15_UNYO PG_ID='Kinou' UNYO_KEY 'MAC_*' と運用設定のスクラップ重量
+    Public gkinoMAC_USE_JYUNO As Boolean                 '加工伝票_受注番号入力
+    Public gkinoMAC_COPY_JYUGOTANTOU As Boolean          '加工伝票_受注の部門担当者をコピー
+    Public gkinoMAC_COPY_JYUNOUNYUSAKI As Boolean        '加工伝票_受注の納入先をコピー
+    Public gkinoMAC_MAC_FL_DEFAULT_JISEKI As Boolean     '加工伝票_加工区分の初期値を実績にする
+    Public gkinoMAC_SCRAPKIN_GENKA_MINUS As Boolean      '加工伝票_スクラップ金額を原価から差し引く
+    Public gkinoMAC_SCRAPJUR_GENKA_PLUS As Boolean       '加工伝票_スクラップ重量を原価に加える
+    Public gunyUSE_SCRAP_JUR As Integer                  'スクラップ重量を使用 0:しない/1:する
+    Public gunySCRAP_JUR_GENTANKA As Decimal             'スクラップ重量原単価
     Public gkinoNYUSYUKO_HISSU_JYUNO As Boolean
     Public gkinoNYUSYUKO_PRIORITY_YUKOZAIKO As Boolean
 

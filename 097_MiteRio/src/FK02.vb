@@ -434,6 +434,8 @@ Public Module FK02
         Dim SUR_KANRI_KBN As genmSurKanriKbn                    ' 数量管理区分
         Dim KNG_HSU_FL As genmKngHsuFl                          ' 金額端数処理フラグ
         Dim JUR_KEI_FL As genmJurKeiFl                          ' 重量計算フラグ
+        Dim KOUSYU_CD As String                                 ' 工種コード (M52_HIN.KOUSYU_CD)
+        Dim KEIJOU_CD As String                                 ' 形状コード (M52_HIN.KEIJOU_CD)
         Dim TANKA_KBN As String                                 ' 商品単価計算方法区分
         Dim G_TANKA_KBN As String                               ' 特価単価計算方法区分
         Dim KAZEI_URICD As String                               ' 課税区分（売上）
@@ -445,6 +447,7 @@ Public Module FK02
         Dim YOTEI_SUR As Decimal                                ' 予定数量
         Dim SUR_HGEN_TNK_NUKI As Decimal                        ' 数量backup当月原価単価
         Dim JUR_HGEN_TNK_NUKI As Decimal                        ' 重量backup当月原価単価
+        Dim HGEN_TNK_NUKI As Decimal                            ' 標準原単価（抜） (M52_HIN.HGEN_TNK_NUKI; merged from 072's FK02)
         Dim SUR_HSIR_TNK_NUKI As Decimal                        ' 数量backup仕入単価
         Dim JUR_HSIR_TNK_NUKI As Decimal                        ' 重量backup仕入単価
         Dim SUR_HURI_TNK_NUKI As Decimal                        ' 数量backup振替単価
@@ -2338,6 +2341,8 @@ Public Module FK02
         PO_HinRec.SUR_KANRI_KBN = CInt(PI_dtRow("SUR_KANRI_KBN")) ' 数量管理区分
         PO_HinRec.KNG_HSU_FL = CInt(PI_dtRow("KNG_HSU_FL")) ' 金額端数処理フラグ
         PO_HinRec.JUR_KEI_FL = CInt(PI_dtRow("JUR_KEI_FL")) ' 重量計算フラグ
+        If PI_dtRow.Table.Columns.Contains("KOUSYU_CD") Then PO_HinRec.KOUSYU_CD = CStr(PI_dtRow("KOUSYU_CD")).Trim() ' 工種コード
+        If PI_dtRow.Table.Columns.Contains("KEIJOU_CD") Then PO_HinRec.KEIJOU_CD = CStr(PI_dtRow("KEIJOU_CD")).Trim() ' 形状コード
         ' Unlike most strings here, TANKA_KBN and G_TANKA_KBN are not trimmed, so any spaces
         ' stored in the column stay in the value.
         PO_HinRec.TANKA_KBN = CStr(PI_dtRow("TANKA_KBN")) ' 商品単価計算方法区分
@@ -2350,6 +2355,7 @@ Public Module FK02
         PO_HinRec.YOTEI_SUR = CDec(PI_dtRow("YOTEI_SUR")) ' 予定数量
         PO_HinRec.SUR_HGEN_TNK_NUKI = CDec(PI_dtRow("SUR_HGEN_TNK_NUKI")) ' 数量backup当月原価単価
         PO_HinRec.JUR_HGEN_TNK_NUKI = CDec(PI_dtRow("JUR_HGEN_TNK_NUKI")) ' 重量backup当月原価単価
+        If PI_dtRow.Table.Columns.Contains("HGEN_TNK_NUKI") Then PO_HinRec.HGEN_TNK_NUKI = CDec(PI_dtRow("HGEN_TNK_NUKI")) ' 標準原単価（抜）
         PO_HinRec.SUR_HSIR_TNK_NUKI = CDec(PI_dtRow("SUR_HSIR_TNK_NUKI")) ' 数量backup仕入単価
         PO_HinRec.JUR_HSIR_TNK_NUKI = CDec(PI_dtRow("JUR_HSIR_TNK_NUKI")) ' 重量backup仕入単価
         PO_HinRec.SUR_HURI_TNK_NUKI = CDec(PI_dtRow("SUR_HURI_TNK_NUKI")) ' 数量backup振替単価
@@ -2394,8 +2400,8 @@ Public Module FK02
         ' 2013/11/14 'L.6↓
         PO_HinRec.HINDO = CInt(PI_dtRow("HINDO"))
         ' 2013/11/14 'L.6↑
-        PO_HinRec.M50_SOUKO_RM = CStr(PI_dtRow("M50_SOUKO_RM")).Trim() ' 倉庫略称 'K.03 2009/11/12
-        PO_HinRec.M50_JIGYOU_CD = CStr(PI_dtRow("M50_JIGYOU_CD")).Trim() ' 事業所コード 'K.03 2009/11/12
+        If PI_dtRow.Table.Columns.Contains("M50_SOUKO_RM") Then PO_HinRec.M50_SOUKO_RM = CStr(PI_dtRow("M50_SOUKO_RM")).Trim() ' 倉庫略称 'K.03 2009/11/12
+        If PI_dtRow.Table.Columns.Contains("M50_JIGYOU_CD") Then PO_HinRec.M50_JIGYOU_CD = CStr(PI_dtRow("M50_JIGYOU_CD")).Trim() ' 事業所コード 'K.03 2009/11/12
 
     End Sub
 
