@@ -139,7 +139,7 @@ Partial Public Class ProcessingInputForm
                 If LC_Rtn <> 0 Then
                     Exit Function
                 End If
-                ' HD_Sa, HD_Sn and the Sa/Kin fields of both capacity groups all use this style.
+                ' The tolerance fields KOUSA_1_P to KOUSA_4_N all use this style.
                 ' Values in them are therefore limited to 0 to 9.999.
                 LC_Rtn = SpdComm.AddNamedStyle_Currency(DetailSpread, C_STYLENAME_KOUSA, 3, 0, 9.999,
                                                 True, PO_ErrMsg, True, True, True,
@@ -193,7 +193,7 @@ Partial Public Class ProcessingInputForm
 
     ''' <summary>
     ''' Builds the field table that places each field on a two-tier row: Retu is the column and Dan
-    ''' the tier. It returns 0 when every FieldId from 0 to IT_RecInfo_End has been set, and -255
+    ''' the tier. It returns 0 when every FieldId from 0 to JMEI_SEQ has been set, and -255
     ''' with PO_ErrMsg otherwise.
     ''' </summary>
     Private Function SetSpdInfo(ByRef PO_ErrMsg As String) As Integer
@@ -207,10 +207,10 @@ Partial Public Class ProcessingInputForm
                 .DanSuu = 2
                 .ColCnt_Dsp = 0             '列数は、セットするData見て決まる
                 .ColCnt_All = 0             '列数は、セットするData見て決まる
-                .FldCnt_Dsp = FieldId.HD_Kyotsu_End + 1
-                .FldCnt_All = FieldId.IT_RecInfo_End + 1
+                .FldCnt_Dsp = FieldId.Count_Dsp
+                .FldCnt_All = FieldId.Count_All
                 ' Fld is indexed directly by FieldId value. The array therefore has to reach
-                ' IT_RecInfo_End, the last hidden field.
+                ' JMEI_SEQ, the last hidden field.
                 ReDim .Fld(.FldCnt_All - 1)
 
                 .BlankCellStyleNm = C_STYLENAME_TEXT
@@ -220,7 +220,7 @@ Partial Public Class ProcessingInputForm
                 I = 0
                 Dim LC_RowCnt As Integer, LC_FldCnt As Integer
 
-                ' The loop walks every FieldId value from 0 up to HD_HinBetu and uses each value
+                ' The loop walks every FieldId value from 0 up to JLINE_NO and uses each value
                 ' as the index into Fld. Every value in that range needs its own Case. A value
                 ' left out stops the method through Case Else with -255, and the later fields stay
                 ' unset.
@@ -237,7 +237,7 @@ Partial Public Class ProcessingInputForm
                         Select Case I
                             'ここからヘッダ
                             '行数と列数を入れる
-                            Case FieldId.HD_Mark
+                            Case FieldId.DelChk
                                 ' The mark cell spans both tiers of column 0 (RowSpan 2) and is
                                 ' skipped when moving between cells.
                                 .Retu = 0
@@ -246,7 +246,7 @@ Partial Public Class ProcessingInputForm
                                 .IsSkip = True
                                 .CellStyleNm = C_STYLENAME_CHK
                                 .ValueAsNewRow = False
-                            Case FieldId.HD_TokuisakiCd
+                            Case FieldId.DENKU_RM
                                 .Retu = 1
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_TEXT
@@ -255,18 +255,18 @@ Partial Public Class ProcessingInputForm
                                 ' editable on a new row. Every other field starts from
                                 ' ValueAsNewRow.
                                 .CanEditAsNewRow = True
-                            Case FieldId.HD_LotNo
+                            Case FieldId.LOT_NO
                                 .Retu = 2
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
                                 .CanEditAsNewRow = True
-                            Case FieldId.HD_LotStock
+                            Case FieldId.LOT_RENBAN
                                 .Retu = 2
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_TEXT_RIGHT
                                 .ValueAsNewRow = ""
-                            Case FieldId.HD_HinCd
+                            Case FieldId.HIN_CD
                                 .Retu = 3
                                 ' Item code spans columns 3 and 4. Nothing else sits on tier 0 of
                                 ' column 4.
@@ -275,126 +275,126 @@ Partial Public Class ProcessingInputForm
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
                                 .CanEditAsNewRow = True
-                            Case FieldId.HD_HinNm
+                            Case FieldId.GNO
                                 .Retu = 3
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = 0
-                            Case FieldId.HD_ColorNm
+                            Case FieldId.HIN_NM1
                                 .Retu = 5
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
-                            Case FieldId.HD_Kikaku
+                            Case FieldId.KIKAKU
                                 .Retu = 5
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
-                            Case FieldId.HD_Shr
+                            Case FieldId.SUNPOU_1
                                 .Retu = 6
                                 .ColSpan = 2
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_SUNPOU
                                 .ValueAsNewRow = 0
-                            Case FieldId.HD_Sa
+                            Case FieldId.KOUSA_1_P
                                 .Retu = 6
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_KOUSA
                                 .ValueAsNewRow = 0
-                            Case FieldId.HD_Sn
+                            Case FieldId.KOUSA_1_N
                                 .Retu = 7
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_KOUSA
                                 .ValueAsNewRow = 0
-                            Case FieldId.HD_Hon_Youryou
+                            Case FieldId.SUNPOU_2
                                 .Retu = 8
                                 .ColSpan = 2
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_SUNPOU
                                 .ValueAsNewRow = 0
-                            Case FieldId.HD_Hon_YouryouSa
+                            Case FieldId.KOUSA_2_P
                                 .Retu = 8
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_KOUSA
                                 .ValueAsNewRow = 0
-                            Case FieldId.HD_Hon_YouryouKin
+                            Case FieldId.KOUSA_2_N
                                 .Retu = 9
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_KOUSA
                                 .ValueAsNewRow = 0
-                            Case FieldId.HD_BymnYoryou
+                            Case FieldId.SUNPOU_4
                                 .Retu = 10
                                 .ColSpan = 2
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_SUNPOU
                                 .ValueAsNewRow = 0
-                            Case FieldId.HD_BymnYoryouSa
+                            Case FieldId.KOUSA_4_P
                                 .Retu = 10
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_KOUSA
                                 .ValueAsNewRow = 0
-                            Case FieldId.HD_BymnYoryouKin
+                            Case FieldId.KOUSA_4_N
                                 .Retu = 11
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_KOUSA
                                 .ValueAsNewRow = 0
-                            Case FieldId.HD_Irisu
+                            Case FieldId.TANI_JUR
                                 .Retu = 12
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_TANIJUR
                                 .ValueAsNewRow = 0D
-                            Case FieldId.HD_Idos_No
+                            Case FieldId.SOUKO_CD
                                 .Retu = 13
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
-                            Case FieldId.HD_Koutei
+                            Case FieldId.SOUKO_RM
                                 .Retu = 13
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
-                            Case FieldId.HD_Sur
+                            Case FieldId.INSU
                                 .Retu = 14
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_SUR
                                 .ValueAsNewRow = 0D
-                            Case FieldId.HD_Jur
+                            Case FieldId.JUR
                                 .Retu = 14
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_JUR
                                 .ValueAsNewRow = 0D
-                            Case FieldId.HD_Tani
+                            Case FieldId.G_TANKA_KBN
                                 .Retu = 15
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_TEXT_MID
                                 .ValueAsNewRow = ""
-                            Case FieldId.HD_ZaiNm
+                            Case FieldId.TANI_NM
                                 .Retu = 15
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
-                            Case FieldId.HD_Tanka
+                            Case FieldId.GENTANKA
                                 .Retu = 16
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_TANKA
                                 .ValueAsNewRow = 0D
-                            Case FieldId.HD_Kin
+                            Case FieldId.GENKA
                                 .Retu = 16
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_KIN
                                 .ValueAsNewRow = 0D
-                            Case FieldId.HD_TargetKbn
+                            Case FieldId.BIKOU
                                 .Retu = C_ZAIFIELD_COLS
                                 .Dan = 0
                                 .ColSpan = 2
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
-                            Case FieldId.HD_ImeNo
+                            Case FieldId.JYU_NO
                                 .Retu = C_ZAIFIELD_COLS
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_TEXT_RIGHT
                                 .ValueAsNewRow = ""
-                            Case FieldId.HD_HinBetu
+                            Case FieldId.JLINE_NO
                                 .Retu = 18
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_INTEGER_HIDE_ZERO
@@ -406,7 +406,7 @@ Partial Public Class ProcessingInputForm
                         End Select
 
                         ' ColCnt_Dsp and ColCnt_All end up as the largest Retu + ColSpan of any
-                        ' header field. HD_TargetKbn at column 17 with ColSpan 2 gives at least
+                        ' header field. BIKOU at column 17 with ColSpan 2 gives at least
                         ' 19. ColCnt_All is kept equal here and is widened only by the hidden loop
                         ' below.
                         If .Retu + .ColSpan > m_SpdInfo.ColCnt_Dsp Then
@@ -416,7 +416,7 @@ Partial Public Class ProcessingInputForm
                     End With
 
                     I = I + 1
-                Loop While I <= FieldId.HD_HinBetu
+                Loop While I <= FieldId.JLINE_NO
 
                 ' Hidden stock fields start in the first column after the visible layout and fill
                 ' it two per column, Dan 0 then Dan 1, before moving one column right. For
@@ -425,9 +425,9 @@ Partial Public Class ProcessingInputForm
                 ' LC_RowCnt holds a column index.
                 LC_RowCnt = m_SpdInfo.ColCnt_Dsp
                 LC_FldCnt = -1
-                ' The loop walks every value from IT_RecInfo_Start to IT_RecInfo_End. Any value in
+                ' The loop walks every value from MEI_SEQ to JMEI_SEQ. Any value in
                 ' that range without a Case below ends the method with -255.
-                I = FieldId.IT_RecInfo_Start
+                I = FieldId.MEI_SEQ
                 Do
                     LC_FldCnt = LC_FldCnt + 1
                     If LC_FldCnt > 1 Then
@@ -446,77 +446,77 @@ Partial Public Class ProcessingInputForm
                         .CanEditAsNewRow = False
 
                         Select Case I
-                            Case FieldId.IT_ZaiInf_Zaikan
+                            Case FieldId.MEI_SEQ
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
-                            Case FieldId.IT_ZaiInf_ZaikoKbn
+                            Case FieldId.DENKU_CD
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = 0
-                            Case FieldId.IT_ZaiInf_Tana
+                            Case FieldId.Hin_JIGYOU_CD
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
-                            Case FieldId.IT_ZaiInf_Zaiko_Youhi
+                            Case FieldId.Hin_ZAIKO_YOUHI
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = FKDef.genmZaikoYouhi.NotNeed
-                            Case FieldId.IT_ZaiInf_LotFl
+                            Case FieldId.Hin_LOT_FL
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = FKDef.genmLotFl.Normal
-                            Case FieldId.IT_ZaiInf_JurHsouFl
+                            Case FieldId.Hin_JUR_HSU_FL
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = FKDef.genmJurHsuFl.MarumeJis
-                            Case FieldId.IT_ZaiInf_Hijyu
+                            Case FieldId.Kou_HIJYU
                                 .CellStyleNm = C_STYLENAME_HIJYU
                                 .ValueAsNewRow = 0D
-                            Case FieldId.IT_ZaiInf_Metuke
+                            Case FieldId.Hyo_METUKE
                                 .CellStyleNm = C_STYLENAME_METUKE
                                 .ValueAsNewRow = 0D
-                            Case FieldId.IT_ZaiInf_JurKeiFl
+                            Case FieldId.Kei_JUR_KEI_FL
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = FKDef.genmJurKeiFl.NotNeed
-                            Case FieldId.IT_ZaiInf_GenkaHou
+                            Case FieldId.Hin_GENKA_HOU
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = FKDef.genmGenkaHou.StandardCost
-                            Case FieldId.IT_ZaiInf_KngHsuFl
+                            Case FieldId.Hin_KNG_HSU_FL
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = FKDef.genmKngHsuFl.Down
-                            Case FieldId.IT_ZaiInf_Zaikou_Tanka
+                            Case FieldId.SurGenTnk_Standard
                                 .CellStyleNm = C_STYLENAME_TANKA
                                 .ValueAsNewRow = 0D
-                            Case FieldId.IT_ZaiInf_Zairyou_Tanka
+                            Case FieldId.JurGenTnk_Standard
                                 .CellStyleNm = C_STYLENAME_TANKA
                                 .ValueAsNewRow = 0D
-                            Case FieldId.IT_ZaiInf_Koumoku_Tanka
+                            Case FieldId.SurZaikoTnk
                                 .CellStyleNm = C_STYLENAME_TANKA
                                 .ValueAsNewRow = 0D
-                            Case FieldId.IT_ZaiInf_Keihi_Tanka
+                            Case FieldId.JurZaikoTnk
                                 .CellStyleNm = C_STYLENAME_TANKA
                                 .ValueAsNewRow = 0
 
-                            Case FieldId.IT_ZaiInf_Gentan
+                            Case FieldId.LotCutCnt
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = 0
 
-                            Case FieldId.IT_ZaiInf_ItemMasterTouroku
+                            Case FieldId.LotUriCnt
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = 0
 
-                            Case FieldId.IT_ZaiInf_MasterSaku_Color
+                            Case FieldId.LotPrdCnt
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = 0
 
-                            Case FieldId.IT_ZaiInf_MasterSaku_Size
+                            Case FieldId.LotNskCnt
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = 0
 
-                            Case FieldId.IT_ZaiInf_MasterSaku_Kataban
+                            Case FieldId.LotMacCnt
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = 0
 
-                            Case FieldId.IT_WORK
+                            Case FieldId.JDATA_NO
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = 0
 
-                            Case FieldId.IT_RecNo
+                            Case FieldId.JMEI_SEQ
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = 0
 
@@ -532,7 +532,7 @@ Partial Public Class ProcessingInputForm
 
                     End With
                     I = I + 1
-                Loop While I <= FieldId.IT_RecInfo_End
+                Loop While I <= FieldId.JMEI_SEQ
             End With
 
             SetSpdInfo = 0
@@ -586,7 +586,7 @@ Partial Public Class ProcessingInputForm
             ' When lots are not needed, both the lot number and the lot stock fields are switched
             ' off together. Their header captions are blanked so the columns show no title.
             If FK01.gunyLOT_YOUHI <> FKDef.genmLotYouhi.Need Then
-                With m_SpdInfo.Fld(FieldId.HD_LotNo)
+                With m_SpdInfo.Fld(FieldId.LOT_NO)
                     ' IsYuko is cleared only here. The order-number fields hidden in
                     ' DispSetting_By_DenpyoKinou keep their IsYuko setting.
                     .IsYuko = False
@@ -594,7 +594,7 @@ Partial Public Class ProcessingInputForm
                     .IsSkip = True
                     spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""
                 End With
-                With m_SpdInfo.Fld(FieldId.HD_LotStock)
+                With m_SpdInfo.Fld(FieldId.LOT_RENBAN)
                     .IsYuko = False
                     .IsDisp = False
                     .IsSkip = True
@@ -622,7 +622,7 @@ Partial Public Class ProcessingInputForm
 
             ' The spec column's caption always comes from settings, whatever the order-number
             ' flag.
-            With m_SpdInfo.Fld(FieldId.HD_Kikaku)
+            With m_SpdInfo.Fld(FieldId.KIKAKU)
                 spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = FK01.gstrKIKAKU_TITLE
             End With
 
@@ -644,15 +644,15 @@ Partial Public Class ProcessingInputForm
                 CustomerNameLabel.Visible = False
             End If
 
-            ' With order numbers off, HD_ImeNo and HD_HinBetu are also hidden and skipped, and
+            ' With order numbers off, JYU_NO and JLINE_NO are also hidden and skipped, and
             ' their captions are blanked.
             If Not FK01.gkinoMAC_USE_JYUNO Then
-                With m_SpdInfo.Fld(FieldId.HD_ImeNo)
+                With m_SpdInfo.Fld(FieldId.JYU_NO)
                     .IsDisp = False
                     .IsSkip = True
                     spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""
                 End With
-                With m_SpdInfo.Fld(FieldId.HD_HinBetu)
+                With m_SpdInfo.Fld(FieldId.JLINE_NO)
                     .IsDisp = False
                     .IsSkip = True
                     spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""

@@ -601,7 +601,7 @@ Partial Public Class ProcessingInputForm
     End Sub
 
     '指定コンテナ（パネルやグループボックス）に含まれる各コントロールの状態変更
-    Private Sub SetChildCtrlEnabled(ByRef PI_Container As System.Windows.Forms.Control, _
+    Private Sub SetChildCtrlEnabled(ByVal PI_Container As System.Windows.Forms.Control, _
                                     ByVal PI_ChildEnabled As Boolean)
 
         Dim container As System.Windows.Forms.Control

@@ -179,68 +179,68 @@ Partial Public Class ProcessingInputForm
                 ' Grid cells have no control name of their own, so the row and column from the
                 ' cell event are mapped to a field index and the help text is chosen by field.
                 Select Case wIdx
-                    Case SpCn_D65Siire.iSpdKESI            '行削除
+                    Case FieldId.DelChk            '行削除
                         lblSetumei.Text = "【行削除】この行を削除する場合はチェックをつけて下さい"
 
-                    Case SpCn_D65Siire.iSpdGno         'G№
+                    Case FieldId.GNO         'G№
                         lblSetumei.Text = "【Gno】材料原価と製品を紐づける場合に同一のナンバーを指定します"
 
-                    Case SpCn_D65Siire.iSpdDensyu         '伝票区分
+                    Case FieldId.DENKU_RM         '伝票区分
                         lblSetumei.Text = "【伝区】リストから選択して下さい"
 
-                    Case SpCn_D65Siire.iSpdhinCd    '商品コード
+                    Case FieldId.HIN_CD    '商品コード
                         lblSetumei.Text = "【商品コード】摘要以外の伝区で必須入力です。入力することで他の項目を入力できるようになります"
 
-                    Case SpCn_D65Siire.iSpdSunpou1, SpCn_D65Siire.iSpdSunpou2              '寸法
+                    Case FieldId.SUNPOU_1, FieldId.SUNPOU_2              '寸法
                         lblSetumei.Text = "【寸法】寸法を入力します"
-                    Case SpCn_D65Siire.iSpdSunpou4                 '長さ
+                    Case FieldId.SUNPOU_4                 '長さ
                         lblSetumei.Text = "【長さ】長さを入力します"
 
-                    Case SpCn_D65Siire.iSpdHINMEI  '品名
+                    Case FieldId.HIN_NM1  '品名
                         lblSetumei.Text = "【品名】商品コード入力時にマスタの品名１が自動設定されます"
 
-                    Case SpCn_D65Siire.iSpdKIKAKU  '規格
+                    Case FieldId.KIKAKU  '規格
                         lblSetumei.Text = "【" & FK01.gstrKIKAKU_TITLE & "】商品コード入力時にマスタの" & FK01.gstrKIKAKU_TITLE & "が自動設定されます"
 
-                    Case SpCn_D65Siire.iSpdLOTNo            'LOTNo
+                    Case FieldId.LOT_NO            'LOTNo
                         lblSetumei.Text = "【LOTNo】手入力可、未入力の場合は自動設定されます。F4(Space)=ﾛｯﾄ別在庫一覧を表示します。"
-                    Case SpCn_D65Siire.iSpdRenban            'LOT連番
+                    Case FieldId.LOT_RENBAN            'LOT連番
                         lblSetumei.Text = "【LOT連番】LOTNo入力時に自動表示されます"
-                    Case SpCn_D65Siire.iSpdSouko
+                    Case FieldId.SOUKO_CD
                         If (FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari) Then   ' 倉庫管理利用
                             lblSetumei.Text = "【倉庫】商品ｺｰﾄﾞ入力時に担当者が所属する事業所の倉庫が自動設定されます。F4、Space=倉庫参照"
                         End If
 
-                    Case SpCn_D65Siire.iSpdIrisu  '員数
+                    Case FieldId.INSU  '員数
                         lblSetumei.Text = "【員数】入力すると金額が自動的に再計算されます。在庫数量の増減に関与します"
 
-                    Case SpCn_D65Siire.iSpdTani  '単位
+                    Case FieldId.TANI_NM  '単位
                         lblSetumei.Text = "【単位】商品コード入力時にマスタの単位が自動設定されます"
 
-                    Case SpCn_D65Siire.iSpdJyuryo  '重量
+                    Case FieldId.JUR  '重量
                         lblSetumei.Text = "【重量】在庫重量の増減に関与します"
 
-                    Case SpCn_D65Siire.iSpdGtankaKbn  '原単価区分
+                    Case FieldId.G_TANKA_KBN  '原単価区分
                         lblSetumei.Text = "【原価単価区分】P=員数×原単価、K=重量×原単価、のいずれかを指定できます。この指定に応じて原価が自動計算されます"
 
-                    Case SpCn_D65Siire.iSpdGentanka  '原単価
+                    Case FieldId.GENTANKA  '原単価
                         lblSetumei.Text = "【原単価】商品マスタの在庫単価または標準原価が初期表示されます"
 
-                    Case SpCn_D65Siire.iSpdGenka                       '原価
+                    Case FieldId.GENKA                       '原価
                         lblSetumei.Text = "【原価】原単価×員数または原単価×重量で自動計算されます"
 
-                    Case SpCn_D65Siire.iSpdBikou  '備考
+                    Case FieldId.BIKOU  '備考
                         lblSetumei.Text = "【備考】この明細に関するコメント等を入力します"
 
-                    Case SpCn_D65Siire.iSpdTanniJyuryo  '単位重量
+                    Case FieldId.TANI_JUR  '単位重量
                         lblSetumei.Text = "【単位重量】寸法を入力すると自動計算されます"
 
-                    Case SpCn_D65Siire.iSpdKOUSA1, SpCn_D65Siire.iSpdKOUSA2, SpCn_D65Siire.iSpdKOUSA3, SpCn_D65Siire.iSpdKOUSA4
+                    Case FieldId.KOUSA_1_P, FieldId.KOUSA_1_N, FieldId.KOUSA_2_P, FieldId.KOUSA_2_N
                         lblSetumei.Text = "【公差】寸法に対する公差を指定します"
-                    Case SpCn_D65Siire.iSpdKOUSA5, SpCn_D65Siire.iSpdKOUSA6
+                    Case FieldId.KOUSA_4_P, FieldId.KOUSA_4_N
                         lblSetumei.Text = "【公差】長さに対する公差を指定します"
 
-                    Case SpCn_D65Siire.iSpdJNO
+                    Case FieldId.JYU_NO
                         lblSetumei.Text = "【(明細)受注No＆受注行No】受注Noと紐付けたい場合は入力します。受注No別原価表で集計が可能となります。F4(space)=受注明細検索画面"
 
                 End Select

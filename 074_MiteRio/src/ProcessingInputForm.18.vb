@@ -767,7 +767,7 @@ Partial Public Class ProcessingInputForm
                 ' and y takes 0, 2, 4 and 6: four records covering rows 0 to 7, with rows 8 and 9
                 ' skipped.
                 For y As Integer = 0 To intRows - .DanSuu + 1 Step .DanSuu
-                    Dim Sakujo As Boolean = GetCellValue_Boolean(Me.spd1_Main, y + .Fld(FieldId.SAKUJO).Dan, .Fld(FieldId.SAKUJO).Retu)
+                    Dim Sakujo As Boolean = GetCellValue_Boolean(Me.spd1_Main, y + .Fld(FieldId.DelChk).Dan, .Fld(FieldId.DelChk).Retu)
                     Dim wrkSoukoRm As String = GetCellValue_String(Me.spd1_Main, y + .Fld(FieldId.SOUKO_RM).Dan, .Fld(FieldId.SOUKO_RM).Retu)
                     wrkSoukoCd = GetCellValue_String(Me.spd1_Main, y + .Fld(FieldId.SOUKO_CD).Dan, .Fld(FieldId.SOUKO_CD).Retu)
                     wrkHinCd = GetCellValue_String(Me.spd1_Main, y + .Fld(FieldId.HIN_CD).Dan, .Fld(FieldId.HIN_CD).Retu)

@@ -89,7 +89,7 @@ Partial Public Class ProcessingInputForm
                 Select Case m_Mode
                     ' Only these modes have a saved slip in m_MacOld. Add2 starts with no old
                     ' amounts.
-                    Case MyMode.Edit2, MyMode.Copy_Board_2
+                    Case MyMode.Edit2, MyMode.QuickEditWithAutoUnload
                         For i As Integer = 0 To m_MacOld.DetailLines.Count - 1
                             ' Saved detail lines with serial 0 are not tied to an existing lot and
                             ' are left out. Their pieces and weight count positive in Old_.
@@ -130,7 +130,7 @@ Partial Public Class ProcessingInputForm
 
                 '材料
                 Select Case m_Mode
-                    Case MyMode.Edit2, MyMode.Copy_Board_2
+                    Case MyMode.Edit2, MyMode.QuickEditWithAutoUnload
                         For i As Integer = 0 To m_MacOld.StockLines.Count - 1
                             If m_MacOld.StockLines(i).SOUKO_CD = PI_SoukoCd AndAlso m_MacOld.StockLines(i).HIN_CD = PI_HinCd AndAlso m_MacOld.StockLines(i).LOT_RENBAN <> 0 Then
                                 With m_MacOld.StockLines(i)
@@ -167,7 +167,7 @@ Partial Public Class ProcessingInputForm
 
                 End Select
                 ' Only Add2 and Edit2 reach this block, and only this block sets PO_dt. In any
-                ' other mode, including Copy_Board_2, the method returns 0 with PO_dt left
+                ' other mode, including QuickEditWithAutoUnload, the method returns 0 with PO_dt left
                 ' Nothing, so callers must handle that case.
                 Select Case m_Mode
                     Case MyMode.Add2, MyMode.Edit2
@@ -213,20 +213,20 @@ Partial Public Class ProcessingInputForm
 
                                 ' A cell's position is the block start plus the field's Dan
                                 ' offset, in column Retu.
-                                ItemKBN = SpdComm.GetCellValue_Boolean(spd1_Main, i + .Fld(SpdC.COL_ItemKBN).Dan, .Fld(SpdC.COL_ItemKBN).Retu)
-                                MY_HIN_CD = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(SpdC.COL_HIN_CD).Dan, .Fld(SpdC.COL_HIN_CD).Retu)
-                                MY_KIKAKU = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(SpdC.COL_KIKAKU).Dan, .Fld(SpdC.COL_KIKAKU).Retu)
-                                MY_SOUKO_CD = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(SpdC.COL_SOUKO_CD).Dan, .Fld(SpdC.COL_SOUKO_CD).Retu)
-                                MY_LOT_NO = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(SpdC.COL_LOT_NO).Dan, .Fld(SpdC.COL_LOT_NO).Retu)
-                                MY_LOT_RENBAN = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(SpdC.COL_LOT_RENBAN).Dan, .Fld(SpdC.COL_LOT_RENBAN).Retu)
-                                MY_BIKOU = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(SpdC.COL_BIKOU).Dan, .Fld(SpdC.COL_BIKOU).Retu)
-                                MY_INSU = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(SpdC.COL_INSU).Dan, .Fld(SpdC.COL_INSU).Retu)
-                                MY_JUR = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(SpdC.COL_JUR).Dan, .Fld(SpdC.COL_JUR).Retu)
-                                A_GENTANKA = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(SpdC.COL_GENTANKA).Dan, .Fld(SpdC.COL_GENTANKA).Retu)
-                                SUNPOU_1 = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(SpdC.COL_SUNPOU_1).Dan, .Fld(SpdC.COL_SUNPOU_1).Retu)
-                                SUNPOU_2 = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(SpdC.COL_SUNPOU_2).Dan, .Fld(SpdC.COL_SUNPOU_2).Retu)
-                                SUNPOU_4 = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(SpdC.COL_SUNPOU_4).Dan, .Fld(SpdC.COL_SUNPOU_4).Retu)
-                                G_TANKA_KBN = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(SpdC.COL_G_TANKA_KBN).Dan, .Fld(SpdC.COL_G_TANKA_KBN).Retu)
+                                ItemKBN = SpdComm.GetCellValue_Boolean(spd1_Main, i + .Fld(FieldId.DelChk).Dan, .Fld(FieldId.DelChk).Retu)
+                                MY_HIN_CD = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(FieldId.HIN_CD).Dan, .Fld(FieldId.HIN_CD).Retu)
+                                MY_KIKAKU = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(FieldId.KIKAKU).Dan, .Fld(FieldId.KIKAKU).Retu)
+                                MY_SOUKO_CD = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(FieldId.SOUKO_CD).Dan, .Fld(FieldId.SOUKO_CD).Retu)
+                                MY_LOT_NO = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(FieldId.LOT_NO).Dan, .Fld(FieldId.LOT_NO).Retu)
+                                MY_LOT_RENBAN = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(FieldId.LOT_RENBAN).Dan, .Fld(FieldId.LOT_RENBAN).Retu)
+                                MY_BIKOU = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(FieldId.BIKOU).Dan, .Fld(FieldId.BIKOU).Retu)
+                                MY_INSU = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(FieldId.INSU).Dan, .Fld(FieldId.INSU).Retu)
+                                MY_JUR = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(FieldId.JUR).Dan, .Fld(FieldId.JUR).Retu)
+                                A_GENTANKA = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(FieldId.GENTANKA).Dan, .Fld(FieldId.GENTANKA).Retu)
+                                SUNPOU_1 = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(FieldId.SUNPOU_1).Dan, .Fld(FieldId.SUNPOU_1).Retu)
+                                SUNPOU_2 = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(FieldId.SUNPOU_2).Dan, .Fld(FieldId.SUNPOU_2).Retu)
+                                SUNPOU_4 = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(FieldId.SUNPOU_4).Dan, .Fld(FieldId.SUNPOU_4).Retu)
+                                G_TANKA_KBN = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(FieldId.G_TANKA_KBN).Dan, .Fld(FieldId.G_TANKA_KBN).Retu)
 
                                 If ItemKBN = False AndAlso MY_HIN_CD = PI_HinCd AndAlso MY_SOUKO_CD = PI_SoukoCd AndAlso MY_LOT_NO.Trim <> "" Then
 
@@ -591,36 +591,36 @@ Partial Public Class ProcessingInputForm
                 With m_SpdInfo
 
                     typArg.HIN_CD = SpdComm.GetCellValue_String(spd1_Main,
-                                                                PI_FirstRow + .Fld(SpdC.COL_HIN_CD).Dan,
-                                                                .Fld(SpdC.COL_HIN_CD).Retu)
+                                                                PI_FirstRow + .Fld(FieldId.HIN_CD).Dan,
+                                                                .Fld(FieldId.HIN_CD).Retu)
                     typArg.HIN_NM1 = SpdComm.GetCellValue_String(spd1_Main,
-                                                                PI_FirstRow + .Fld(SpdC.COL_HIN_NM).Dan,
-                                                                .Fld(SpdC.COL_HIN_NM).Retu)
+                                                                PI_FirstRow + .Fld(FieldId.HIN_NM1).Dan,
+                                                                .Fld(FieldId.HIN_NM1).Retu)
                     typArg.HIN_NM2 = SpdComm.GetCellValue_String(spd1_Main,
-                                                                PI_FirstRow + .Fld(SpdC.COL_KIKAKU).Dan,
-                                                                .Fld(SpdC.COL_KIKAKU).Retu)
+                                                                PI_FirstRow + .Fld(FieldId.KIKAKU).Dan,
+                                                                .Fld(FieldId.KIKAKU).Retu)
                     typArg.SUNPOU_1 = SpdComm.GetCellValue_Decimal(spd1_Main,
-                                                                PI_FirstRow + .Fld(SpdC.COL_SUNPOU_1).Dan,
-                                                                .Fld(SpdC.COL_SUNPOU_1).Retu)
+                                                                PI_FirstRow + .Fld(FieldId.SUNPOU_1).Dan,
+                                                                .Fld(FieldId.SUNPOU_1).Retu)
 
                     typArg.SUNPOU_2 = SpdComm.GetCellValue_Decimal(spd1_Main,
-                                                                PI_FirstRow + .Fld(SpdC.COL_SUNPOU_2).Dan,
-                                                                .Fld(SpdC.COL_SUNPOU_2).Retu)
+                                                                PI_FirstRow + .Fld(FieldId.SUNPOU_2).Dan,
+                                                                .Fld(FieldId.SUNPOU_2).Retu)
 
                     typArg.SUNPOU_4 = SpdComm.GetCellValue_Decimal(spd1_Main,
-                                                                PI_FirstRow + .Fld(SpdC.COL_SUNPOU_4).Dan,
-                                                                .Fld(SpdC.COL_SUNPOU_4).Retu)
+                                                                PI_FirstRow + .Fld(FieldId.SUNPOU_4).Dan,
+                                                                .Fld(FieldId.SUNPOU_4).Retu)
 
                     typArg.SOUKO_CD = SpdComm.GetCellValue_String(spd1_Main,
-                                                                  PI_FirstRow + .Fld(SpdC.COL_SOUKO_CD).Dan,
-                                                                  .Fld(SpdC.COL_SOUKO_CD).Retu)
+                                                                  PI_FirstRow + .Fld(FieldId.SOUKO_CD).Dan,
+                                                                  .Fld(FieldId.SOUKO_CD).Retu)
                     typArg.SOUKO_RM = SpdComm.GetCellValue_String(spd1_Main,
-                                                                  PI_FirstRow + .Fld(SpdC.COL_SOUKO_RM).Dan,
-                                                                  .Fld(SpdC.COL_SOUKO_RM).Retu)
+                                                                  PI_FirstRow + .Fld(FieldId.SOUKO_RM).Dan,
+                                                                  .Fld(FieldId.SOUKO_RM).Retu)
 
                     LOT_RENBAN_STR = SpdComm.GetCellValue_String(spd1_Main,
-                                                                 PI_FirstRow + .Fld(SpdC.COL_LOT_RENBAN).Dan,
-                                                                 .Fld(SpdC.COL_LOT_RENBAN).Retu)
+                                                                 PI_FirstRow + .Fld(FieldId.LOT_RENBAN).Dan,
+                                                                 .Fld(FieldId.LOT_RENBAN).Retu)
 
                     typArg.LotNoAimai = PI_SearchLotNo
                 End With

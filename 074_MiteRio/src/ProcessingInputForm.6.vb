@@ -73,7 +73,7 @@ Partial Public Class ProcessingInputForm
             Case Keys.Return
                 e.Handled = True
                 ' Return moves forward and Shift+Return moves back.
-                SetFocusToNextControl(Me, DirectCast(sender, Control), Not e.Shift, DirectCast(sender, Control).TabStop)
+                SetFocusToNextControl(Me, DirectCast(sender, Control), Not e.Shift, DirectCast(sender, Control).TabStop, True)
 
         End Select
 
@@ -177,7 +177,7 @@ Partial Public Class ProcessingInputForm
 
             Case Keys.Return
                 e.Handled = True
-                SetFocusToNextControl(Me, DirectCast(sender, Control), Not e.Shift, DirectCast(sender, Control).TabStop)
+                SetFocusToNextControl(Me, DirectCast(sender, Control), Not e.Shift, DirectCast(sender, Control).TabStop, True)
 
         End Select
 
@@ -479,8 +479,8 @@ Partial Public Class ProcessingInputForm
                                                         "", _
                                                         False, _
                                                         FK03JyuMei.genmFK03JyuMei_JyuStateBit.KeikakuJyoTo _
-                                                        Or FK03JyuMei.genmFK03JyuMei_JyuStateBit.SyukaZumi_Mi _
-                                                        Or FK03JyuMei.genmFK03JyuMei_JyuStateBit.Syukko_Cyu, _
+                                                        Or FK03JyuMei.genmFK03JyuMei_JyuStateBit.SyukaZumi _
+                                                        Or FK03JyuMei.genmFK03JyuMei_JyuStateBit.Syukko, _
                                                         FK03JyuMei.genmFK03JyuMei_SyukkaFlBit.Any, _
                                                         pJyutyuIn, _
                                                         FK01.FK01_Kengen_CanUse(Me.m_nKyokaKbn_JyuDsp) And FK01_Kengen_CanSyokai(Me.m_nKyokaKbn_JyuDsp), _

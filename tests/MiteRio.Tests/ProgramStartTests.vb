@@ -8,6 +8,7 @@ Public Class ProgramStartTests
 
     <Theory>
     <InlineData("M66")>
+    <InlineData("D65")>
     <InlineData("D61")>
     <InlineData("D21")>
     <InlineData("D71")>
