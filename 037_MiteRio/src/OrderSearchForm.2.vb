@@ -151,7 +151,7 @@ Partial Public Class OrderSearchForm
             lblHinBnr6_Title.Text = FK01.gstrHIN_BNR6.Trim
 
             '品種分類コンボ設定（使用可能な分類のみ）
-            If FK04.FK04_SetCombo_HinSyu(True, "4", PO_ErrMsg, cboHinSyu) < Com01Def.C_OK Then
+            If FK04.FK04_SetCombo_HinSyu(True, PO_ErrMsg, cboHinSyu) < Com01Def.C_OK Then
                 Return -255
             End If
 

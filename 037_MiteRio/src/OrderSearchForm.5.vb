@@ -192,9 +192,9 @@ Partial Public Class OrderSearchForm
             End If
             '品名(LIKE) AND ※複数AND検索
             If Trim(txtHinNm_Like.Text) <> "" Then
-                ' Occurrences of Chr(-32448) are turned into spaces before the split, so they also
+                ' Full-width spaces (ChrW(&H3000)) are turned into spaces before the split, so they also
                 ' separate words. Empty pieces from repeated spaces are skipped.
-                Dim aryHinNmLike As String() = Trim(txtHinNm_Like.Text.Replace(Chr(-32448), " "c)).Split(" "c)
+                Dim aryHinNmLike As String() = Trim(txtHinNm_Like.Text.Replace(ChrW(&H3000), " "c)).Split(" "c)
                 For Each itmHinNmLike As String In aryHinNmLike
                     If Trim(itmHinNmLike) <> "" Then
                         ' Each word adds its own condition joined by AND, so every word must
@@ -681,7 +681,7 @@ Partial Public Class OrderSearchForm
                 End If
                 '品名(LIKE) AND ※複数AND検索
                 If Trim(txtHinNm_Like.Text) <> "" Then
-                    Dim aryHinNmLike As String() = Trim(txtHinNm_Like.Text.Replace(Chr(-32448), " "c)).Split(" "c)
+                    Dim aryHinNmLike As String() = Trim(txtHinNm_Like.Text.Replace(ChrW(&H3000), " "c)).Split(" "c)
                     For Each itmHinNmLike As String In aryHinNmLike
                         If Trim(itmHinNmLike) <> "" Then
                             strSQL.AppendLine(" ((LOWER(JBL.HIN_NM1) LIKE LOWER(N'%" + Com06.Com06_ForSql(Trim(itmHinNmLike), False) + "%') COLLATE Japanese_CI_AI )  OR (LOWER(JBL.KIKAKU) LIKE LOWER(N'%" + Com06.Com06_ForSql(Trim(itmHinNmLike), False) + "%') COLLATE Japanese_CI_AI )) AND ")

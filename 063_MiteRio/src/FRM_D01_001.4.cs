@@ -860,7 +860,7 @@ namespace MiteRio
                             case 2:
                                 {
                                     // 計
-                                    lblSetumei.Text = "【切断賃区分】" + Conversions.ToString(SCComm.genmUriSetuKbn.me_setu_Non) + "=切断なし、" + Conversions.ToString(SCComm.genmUriSetuKbn.me_setu_Syouhin_setu) + "=商品単価＋切断賃単価、" + Conversions.ToString(SCComm.genmUriSetuKbn.me_setu_setuonly) + "=切断賃単価のみ　のいずれがを指定できます。「鋼種形状寸法別単価」の売上単価と切断単価をもとに、単価の初期値として採用します";
+                                    lblSetumei.Text = "【切断賃区分】" + Conversions.ToString((int)FKDef.genmCutTnkKbn.None) + "=切断なし、" + Conversions.ToString((int)FKDef.genmCutTnkKbn.CutPlus) + "=商品単価＋切断賃単価、" + Conversions.ToString((int)FKDef.genmCutTnkKbn.CutOnly) + "=切断賃単価のみ　のいずれがを指定できます。「鋼種形状寸法別単価」の売上単価と切断単価をもとに、単価の初期値として採用します";
                                     break;
                                 }
 

@@ -28,27 +28,27 @@ namespace MiteRio {
             FarPoint.Win.Spread.SheetView L_Spd = null;
 
             L_Spd = spd1_Main;
-            L_Taniryo = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.TANRYO_QUA].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.TANRYO_QUA].Retu);
+            L_Taniryo = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.TANRYO_QUA].Dan, m_SpdInfo.Fld[(int)fldId.TANRYO_QUA].Retu);
             spd1_Main = L_Spd;
 
             L_Spd = spd1_Main;
-            L_Tanjuryo = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.TANJURYO].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.TANJURYO].Retu);
+            L_Tanjuryo = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.TANJURYO].Dan, m_SpdInfo.Fld[(int)fldId.TANJURYO].Retu);
             spd1_Main = L_Spd;
 
             L_Spd = spd1_Main;
-            L_JurKei_Fl = (FKDef.genmJurKeiFl)SpdComm.GetCellValue_Integer(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.JURKEI_FL].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.JURKEI_FL].Retu);
+            L_JurKei_Fl = (FKDef.genmJurKeiFl)SpdComm.GetCellValue_Integer(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.JURKEI_FL].Dan, m_SpdInfo.Fld[(int)fldId.JURKEI_FL].Retu);
             spd1_Main = L_Spd;
 
             L_Spd = spd1_Main;
-            L_JurKeiTanka = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.JURKEITANKA].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.JURKEITANKA].Retu);
+            L_JurKeiTanka = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.JURKEITANKA].Dan, m_SpdInfo.Fld[(int)fldId.JURKEITANKA].Retu);
             spd1_Main = L_Spd;
 
             L_Spd = spd1_Main;
-            L_Janryo = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.JANRYO_QUA].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.JANRYO_QUA].Retu);
+            L_Janryo = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.JANRYO_QUA].Dan, m_SpdInfo.Fld[(int)fldId.JANRYO_QUA].Retu);
             spd1_Main = L_Spd;
 
             L_Spd = spd1_Main;
-            L_JurHsu_Fl = (FKDef.genmJurHsuFl)System.Convert.ToInt32(SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.JURHSU_FL].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.JURHSU_FL].Retu));
+            L_JurHsu_Fl = (FKDef.genmJurHsuFl)System.Convert.ToInt32(SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.JURHSU_FL].Dan, m_SpdInfo.Fld[(int)fldId.JURHSU_FL].Retu));
             spd1_Main = L_Spd;
 
             //-----------------------------------------
@@ -65,7 +65,7 @@ namespace MiteRio {
 
                 L_Henkousyo = false;
                 L_Spd = spd1_Main;
-                SpdComm.SetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.TANJURYO].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.TANJURYO].Retu, L_Tanjuryo, ref L_Henkousyo);
+                SpdComm.SetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.TANJURYO].Dan, m_SpdInfo.Fld[(int)fldId.TANJURYO].Retu, L_Tanjuryo, ref L_Henkousyo);
                 spd1_Main = L_Spd;
 
                 // 金額計算
@@ -141,58 +141,58 @@ namespace MiteRio {
             FarPoint.Win.Spread.SheetView L_Spd = null;
 
             L_Spd = spd1_Main;
-            L_CutTnk_Kbn = (FKDef.genmCutTnkKbn)SpdComm.GetCellValue_Integer(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.CUT_TNK_KBN].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.CUT_TNK_KBN].Retu);
+            L_CutTnk_Kbn = (FKDef.genmCutTnkKbn)SpdComm.GetCellValue_Integer(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.CUT_TNK_KBN].Dan, m_SpdInfo.Fld[(int)fldId.CUT_TNK_KBN].Retu);
             spd1_Main = L_Spd;
             L_Spd = spd1_Main;
-            L_Denku = SpdComm.GetCellValue_String(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.DENKU_CD].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.DENKU_CD].Retu);
+            L_Denku = SpdComm.GetCellValue_String(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.DENKU_CD].Dan, m_SpdInfo.Fld[(int)fldId.DENKU_CD].Retu);
             spd1_Main = L_Spd;
             L_Spd = spd1_Main;
-            L_Sinsyu = SpdComm.GetCellValue_String(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.SINSYU_KBN].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.SINSYU_KBN].Retu);
+            L_Sinsyu = SpdComm.GetCellValue_String(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.SINSYU_KBN].Dan, m_SpdInfo.Fld[(int)fldId.SINSYU_KBN].Retu);
             spd1_Main = L_Spd;
             L_Spd = spd1_Main;
-            L_GenryouUnitPrc = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.GENKAUNIT_PRC].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.GENKAUNIT_PRC].Retu);
+            L_GenryouUnitPrc = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.GENKAUNIT_PRC].Dan, m_SpdInfo.Fld[(int)fldId.GENKAUNIT_PRC].Retu);
             spd1_Main = L_Spd;
             L_Spd = spd1_Main;
-            L_JurKeiUnitPrc = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.JURKEIUNIT_PRC].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.JURKEIUNIT_PRC].Retu);
+            L_JurKeiUnitPrc = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.JURKEIUNIT_PRC].Dan, m_SpdInfo.Fld[(int)fldId.JURKEIUNIT_PRC].Retu);
             spd1_Main = L_Spd;
             L_Spd = spd1_Main;
-            L_Janryo = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.JANRYO_QUA].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.JANRYO_QUA].Retu);
+            L_Janryo = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.JANRYO_QUA].Dan, m_SpdInfo.Fld[(int)fldId.JANRYO_QUA].Retu);
             spd1_Main = L_Spd;
             L_Spd = spd1_Main;
-            L_JkTanka_Kbn = SpdComm.GetCellValue_String(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.JTANKA_KBN].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.JTANKA_KBN].Retu);
+            L_JkTanka_Kbn = SpdComm.GetCellValue_String(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.JTANKA_KBN].Dan, m_SpdInfo.Fld[(int)fldId.JTANKA_KBN].Retu);
             spd1_Main = L_Spd;
             L_Spd = spd1_Main;
-            L_GhTanka_Kbn = SpdComm.GetCellValue_String(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.GHTANKA_KBN].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.GHTANKA_KBN].Retu);
+            L_GhTanka_Kbn = SpdComm.GetCellValue_String(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.GHTANKA_KBN].Dan, m_SpdInfo.Fld[(int)fldId.GHTANKA_KBN].Retu);
             spd1_Main = L_Spd;
             L_Spd = spd1_Main;
-            L_Taniryo = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.TANRYO_QUA].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.TANRYO_QUA].Retu);
+            L_Taniryo = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.TANRYO_QUA].Dan, m_SpdInfo.Fld[(int)fldId.TANRYO_QUA].Retu);
             spd1_Main = L_Spd;
             L_Spd = spd1_Main;
-            L_Tanjuryo = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.TANJURYO].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.TANJURYO].Retu);
+            L_Tanjuryo = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.TANJURYO].Dan, m_SpdInfo.Fld[(int)fldId.TANJURYO].Retu);
             spd1_Main = L_Spd;
             L_Spd = spd1_Main;
-            L_GTanka_Kbn = SpdComm.GetCellValue_String(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.GTANKA_KBN].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.GTANKA_KBN].Retu);
+            L_GTanka_Kbn = SpdComm.GetCellValue_String(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.GTANKA_KBN].Dan, m_SpdInfo.Fld[(int)fldId.GTANKA_KBN].Retu);
             spd1_Main = L_Spd;
             L_Spd = spd1_Main;
-            L_GTanka = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.GTANKA].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.GTANKA].Retu);
+            L_GTanka = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.GTANKA].Dan, m_SpdInfo.Fld[(int)fldId.GTANKA].Retu);
             spd1_Main = L_Spd;
             L_Spd = spd1_Main;
-            L_TankaKyodou_Kbn = SpdComm.GetCellValue_String(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.KYODOTANKA_KBN].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.KYODOTANKA_KBN].Retu);
+            L_TankaKyodou_Kbn = SpdComm.GetCellValue_String(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.KYODOTANKA_KBN].Dan, m_SpdInfo.Fld[(int)fldId.KYODOTANKA_KBN].Retu);
             spd1_Main = L_Spd;
             L_Spd = spd1_Main;
-            L_Tanka = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.TANKA].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.TANKA].Retu);
+            L_Tanka = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.TANKA].Dan, m_SpdInfo.Fld[(int)fldId.TANKA].Retu);
             spd1_Main = L_Spd;
             L_Spd = spd1_Main;
-            L_JurKei_Fl = (FKDef.genmJurKeiFl)SpdComm.GetCellValue_Integer(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.JURKEI_FL].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.JURKEI_FL].Retu);
+            L_JurKei_Fl = (FKDef.genmJurKeiFl)SpdComm.GetCellValue_Integer(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.JURKEI_FL].Dan, m_SpdInfo.Fld[(int)fldId.JURKEI_FL].Retu);
             spd1_Main = L_Spd;
             L_Spd = spd1_Main;
-            L_JurKeiTanka = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.JURKEITANKA].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.JURKEITANKA].Retu);
+            L_JurKeiTanka = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.JURKEITANKA].Dan, m_SpdInfo.Fld[(int)fldId.JURKEITANKA].Retu);
             spd1_Main = L_Spd;
             L_Spd = spd1_Main;
-            L_ZeiRitu = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.ZEIRITU].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.ZEIRITU].Retu);
+            L_ZeiRitu = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.ZEIRITU].Dan, m_SpdInfo.Fld[(int)fldId.ZEIRITU].Retu);
             spd1_Main = L_Spd;
             L_Spd = spd1_Main;
-            L_JurHsu_Fl = (FKDef.genmJurHsuFl)System.Convert.ToInt32(SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.JURHSU_FL].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.JURHSU_FL].Retu));
+            L_JurHsu_Fl = (FKDef.genmJurHsuFl)System.Convert.ToInt32(SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.JURHSU_FL].Dan, m_SpdInfo.Fld[(int)fldId.JURHSU_FL].Retu));
             spd1_Main = L_Spd;
 
             //-----------------------------------------
@@ -222,7 +222,7 @@ namespace MiteRio {
 
                     L_Henkousyo = false;
                     L_Spd = spd1_Main;
-                    SpdComm.SetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.TANKA].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.TANKA].Retu, L_Tanka, ref L_Henkousyo);
+                    SpdComm.SetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.TANKA].Dan, m_SpdInfo.Fld[(int)fldId.TANKA].Retu, L_Tanka, ref L_Henkousyo);
                     spd1_Main = L_Spd;
                 }
             }
@@ -244,7 +244,7 @@ namespace MiteRio {
             //-----------------------------------------
             L_Henkousyo = false;
             L_Spd = spd1_Main;
-            SpdComm.SetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.JYU_NAGASA].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.JYU_NAGASA].Retu, L_JyuNagasa, ref L_Henkousyo);
+            SpdComm.SetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.JYU_NAGASA].Dan, m_SpdInfo.Fld[(int)fldId.JYU_NAGASA].Retu, L_JyuNagasa, ref L_Henkousyo);
             spd1_Main = L_Spd;
 
             //-----------------------------------------
@@ -253,7 +253,7 @@ namespace MiteRio {
             if (L_JurKei_Fl != FKDef.genmJurKeiFl.NotNeed) {
                 L_Henkousyo = false;
                 L_Spd = spd1_Main;
-                SpdComm.SetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.TANJURYO].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.TANJURYO].Retu, L_Tanjuryo, ref L_Henkousyo);
+                SpdComm.SetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.TANJURYO].Dan, m_SpdInfo.Fld[(int)fldId.TANJURYO].Retu, L_Tanjuryo, ref L_Henkousyo);
                 spd1_Main = L_Spd;
                 if (L_Henkousyo == true) {
                     SpdInput_On_Jur(PI_FirstRow, PI_RefreshTotal);
@@ -276,7 +276,7 @@ namespace MiteRio {
             //-----------------------------------------
             L_Henkousyo = false;
             L_Spd = spd1_Main;
-            SpdComm.SetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.TANKA_DISP].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.TANKA_DISP].Retu, L_TankaDisp, ref L_Henkousyo);
+            SpdComm.SetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.TANKA_DISP].Dan, m_SpdInfo.Fld[(int)fldId.TANKA_DISP].Retu, L_TankaDisp, ref L_Henkousyo);
             spd1_Main = L_Spd;
 
             //-----------------------------------------
@@ -284,7 +284,7 @@ namespace MiteRio {
             //-----------------------------------------
             L_Henkousyo = false;
             L_Spd = spd1_Main;
-            SpdComm.SetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.GENKA_KIN].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.GENKA_KIN].Retu, L_Genka, ref L_Henkousyo);
+            SpdComm.SetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.GENKA_KIN].Dan, m_SpdInfo.Fld[(int)fldId.GENKA_KIN].Retu, L_Genka, ref L_Henkousyo);
             spd1_Main = L_Spd;
             SpdInput_On_Genka(PI_FirstRow, false);
 
@@ -293,7 +293,7 @@ namespace MiteRio {
             //-----------------------------------------
             L_Henkousyo = false;
             L_Spd = spd1_Main;
-            SpdComm.SetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.KIN].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.KIN].Retu, L_Kin, ref L_Henkousyo);
+            SpdComm.SetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.KIN].Dan, m_SpdInfo.Fld[(int)fldId.KIN].Retu, L_Kin, ref L_Henkousyo);
             spd1_Main = L_Spd;
             SpdInput_On_Kin(PI_FirstRow, false);
 
@@ -368,49 +368,49 @@ namespace MiteRio {
             FarPoint.Win.Spread.SheetView L_Spd = null;
 
             L_Spd = spd1_Main;
-            L_CutTnk_Kbn = (FKDef.genmCutTnkKbn)SpdComm.GetCellValue_Integer(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.CUT_TNK_KBN].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.CUT_TNK_KBN].Retu);
+            L_CutTnk_Kbn = (FKDef.genmCutTnkKbn)SpdComm.GetCellValue_Integer(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.CUT_TNK_KBN].Dan, m_SpdInfo.Fld[(int)fldId.CUT_TNK_KBN].Retu);
             spd1_Main = L_Spd;
             L_Spd = spd1_Main;
-            L_Denku = SpdComm.GetCellValue_String(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.DENKU_CD].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.DENKU_CD].Retu);
+            L_Denku = SpdComm.GetCellValue_String(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.DENKU_CD].Dan, m_SpdInfo.Fld[(int)fldId.DENKU_CD].Retu);
             spd1_Main = L_Spd;
             L_Spd = spd1_Main;
-            L_Sin = SpdComm.GetCellValue_String(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.SINSYU_KBN].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.SINSYU_KBN].Retu);
+            L_Sin = SpdComm.GetCellValue_String(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.SINSYU_KBN].Dan, m_SpdInfo.Fld[(int)fldId.SINSYU_KBN].Retu);
             spd1_Main = L_Spd;
             L_Spd = spd1_Main;
-            L_Taniryo = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.TANRYO_QUA].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.TANRYO_QUA].Retu);
+            L_Taniryo = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.TANRYO_QUA].Dan, m_SpdInfo.Fld[(int)fldId.TANRYO_QUA].Retu);
             spd1_Main = L_Spd;
             L_Spd = spd1_Main;
-            L_Tanjuryo = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.TANJURYO].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.TANJURYO].Retu);
+            L_Tanjuryo = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.TANJURYO].Dan, m_SpdInfo.Fld[(int)fldId.TANJURYO].Retu);
             spd1_Main = L_Spd;
             L_Spd = spd1_Main;
-            L_GTanka_Kbn = SpdComm.GetCellValue_String(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.GTANKA_KBN].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.GTANKA_KBN].Retu);
+            L_GTanka_Kbn = SpdComm.GetCellValue_String(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.GTANKA_KBN].Dan, m_SpdInfo.Fld[(int)fldId.GTANKA_KBN].Retu);
             spd1_Main = L_Spd;
             L_Spd = spd1_Main;
-            L_GhTanka = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.GTANKA].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.GTANKA].Retu);
+            L_GhTanka = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.GTANKA].Dan, m_SpdInfo.Fld[(int)fldId.GTANKA].Retu);
             spd1_Main = L_Spd;
             L_Spd = spd1_Main;
-            L_KyouDouTanka_Kbn = SpdComm.GetCellValue_String(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.KYODOTANKA_KBN].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.KYODOTANKA_KBN].Retu);
+            L_KyouDouTanka_Kbn = SpdComm.GetCellValue_String(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.KYODOTANKA_KBN].Dan, m_SpdInfo.Fld[(int)fldId.KYODOTANKA_KBN].Retu);
             spd1_Main = L_Spd;
             L_Spd = spd1_Main;
-            L_Tanka = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.TANKA].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.TANKA].Retu);
+            L_Tanka = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.TANKA].Dan, m_SpdInfo.Fld[(int)fldId.TANKA].Retu);
             spd1_Main = L_Spd;
             L_Spd = spd1_Main;
-            L_ZeiRitu = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.ZEIRITU].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.ZEIRITU].Retu);
+            L_ZeiRitu = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.ZEIRITU].Dan, m_SpdInfo.Fld[(int)fldId.ZEIRITU].Retu);
             spd1_Main = L_Spd;
             L_Spd = spd1_Main;
-            L_GenkaUnitPrc = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.GENKAUNIT_PRC].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.GENKAUNIT_PRC].Retu);
+            L_GenkaUnitPrc = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.GENKAUNIT_PRC].Dan, m_SpdInfo.Fld[(int)fldId.GENKAUNIT_PRC].Retu);
             spd1_Main = L_Spd;
             L_Spd = spd1_Main;
-            L_JurKeiUnitPrc = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.JURKEIUNIT_PRC].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.JURKEIUNIT_PRC].Retu);
+            L_JurKeiUnitPrc = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.JURKEIUNIT_PRC].Dan, m_SpdInfo.Fld[(int)fldId.JURKEIUNIT_PRC].Retu);
             spd1_Main = L_Spd;
             L_Spd = spd1_Main;
-            L_Janryo = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.JANRYO_QUA].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.JANRYO_QUA].Retu);
+            L_Janryo = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.JANRYO_QUA].Dan, m_SpdInfo.Fld[(int)fldId.JANRYO_QUA].Retu);
             spd1_Main = L_Spd;
             L_Spd = spd1_Main;
-            L_JkTanka_Kbn = SpdComm.GetCellValue_String(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.JTANKA_KBN].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.JTANKA_KBN].Retu);
+            L_JkTanka_Kbn = SpdComm.GetCellValue_String(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.JTANKA_KBN].Dan, m_SpdInfo.Fld[(int)fldId.JTANKA_KBN].Retu);
             spd1_Main = L_Spd;
             L_Spd = spd1_Main;
-            L_GhTanka_Kbn = SpdComm.GetCellValue_String(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.GHTANKA_KBN].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.GHTANKA_KBN].Retu);
+            L_GhTanka_Kbn = SpdComm.GetCellValue_String(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.GHTANKA_KBN].Dan, m_SpdInfo.Fld[(int)fldId.GHTANKA_KBN].Retu);
             spd1_Main = L_Spd;
 
             //-----------------------------------------
@@ -428,7 +428,7 @@ namespace MiteRio {
 
                     L_Henkousyo = false;
                     L_Spd = spd1_Main;
-                    SpdComm.SetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.TANKA].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.TANKA].Retu, L_Tanka, ref L_Henkousyo);
+                    SpdComm.SetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.TANKA].Dan, m_SpdInfo.Fld[(int)fldId.TANKA].Retu, L_Tanka, ref L_Henkousyo);
                     spd1_Main = L_Spd;
                 }
             }
@@ -458,7 +458,7 @@ namespace MiteRio {
 
             L_Henkousyo = false;
             L_Spd = spd1_Main;
-            SpdComm.SetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.TANKA_DISP].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.TANKA_DISP].Retu, L_TankaDisp, ref L_Henkousyo);
+            SpdComm.SetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.TANKA_DISP].Dan, m_SpdInfo.Fld[(int)fldId.TANKA_DISP].Retu, L_TankaDisp, ref L_Henkousyo);
             spd1_Main = L_Spd;
 
             //-----------------------------------------
@@ -466,14 +466,14 @@ namespace MiteRio {
             //-----------------------------------------
             L_Henkousyo = false;
             L_Spd = spd1_Main;
-            SpdComm.SetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.GENKA_KIN].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.GENKA_KIN].Retu, L_Genka, ref L_Henkousyo);
+            SpdComm.SetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.GENKA_KIN].Dan, m_SpdInfo.Fld[(int)fldId.GENKA_KIN].Retu, L_Genka, ref L_Henkousyo);
             spd1_Main = L_Spd;
             SpdInput_On_Genka(PI_FirstRow, false);
 
             {
                 L_Henkousyo = false;
                 L_Spd = spd1_Main;
-                SpdComm.SetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.KIN].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.KIN].Retu, L_Kin, ref L_Henkousyo);
+                SpdComm.SetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.KIN].Dan, m_SpdInfo.Fld[(int)fldId.KIN].Retu, L_Kin, ref L_Henkousyo);
                 spd1_Main = L_Spd;
             }
 
@@ -541,46 +541,46 @@ namespace MiteRio {
 
             // 電区分コード
             L_Spd = spd1_Main;
-            L_Denku = SpdComm.GetCellValue_String(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.DENKU_CD].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.DENKU_CD].Retu);
+            L_Denku = SpdComm.GetCellValue_String(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.DENKU_CD].Dan, m_SpdInfo.Fld[(int)fldId.DENKU_CD].Retu);
             spd1_Main = L_Spd;
             {
                 L_Denku_Idx = FK07.FK07_GetDenkuIdx(ref m_DenkuMit, L_Denku);
             }
 
             L_Spd = spd1_Main;
-            L_Taniryo = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.TANRYO_QUA].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.TANRYO_QUA].Retu);
+            L_Taniryo = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.TANRYO_QUA].Dan, m_SpdInfo.Fld[(int)fldId.TANRYO_QUA].Retu);
             spd1_Main = L_Spd;
 
             L_Spd = spd1_Main;
-            L_Tanjuryo = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.TANJURYO].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.TANJURYO].Retu);
+            L_Tanjuryo = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.TANJURYO].Dan, m_SpdInfo.Fld[(int)fldId.TANJURYO].Retu);
             spd1_Main = L_Spd;
 
             L_Spd = spd1_Main;
-            L_GTanka_Kbn = SpdComm.GetCellValue_String(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.GTANKA_KBN].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.GTANKA_KBN].Retu);
+            L_GTanka_Kbn = SpdComm.GetCellValue_String(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.GTANKA_KBN].Dan, m_SpdInfo.Fld[(int)fldId.GTANKA_KBN].Retu);
             spd1_Main = L_Spd;
 
             L_Spd = spd1_Main;
-            L_KouTanka = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.GTANKA].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.GTANKA].Retu);
+            L_KouTanka = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.GTANKA].Dan, m_SpdInfo.Fld[(int)fldId.GTANKA].Retu);
             spd1_Main = L_Spd;
 
             L_Spd = spd1_Main;
-            L_Genka_Kbn = (FKDef.genmGenkaHou)SpdComm.GetCellValue_Integer(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.GENKA_HOU].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.GENKA_HOU].Retu);
+            L_Genka_Kbn = (FKDef.genmGenkaHou)SpdComm.GetCellValue_Integer(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.GENKA_HOU].Dan, m_SpdInfo.Fld[(int)fldId.GENKA_HOU].Retu);
             spd1_Main = L_Spd;
 
             L_Spd = spd1_Main;
-            L_T_Tanka = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.T_KANSEN_TANKA].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.T_KANSEN_TANKA].Retu);
+            L_T_Tanka = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.T_KANSEN_TANKA].Dan, m_SpdInfo.Fld[(int)fldId.T_KANSEN_TANKA].Retu);
             spd1_Main = L_Spd;
 
             L_Spd = spd1_Main;
-            L_K_Tanka = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.K_KANSEN_TANKA].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.K_KANSEN_TANKA].Retu);
+            L_K_Tanka = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.K_KANSEN_TANKA].Dan, m_SpdInfo.Fld[(int)fldId.K_KANSEN_TANKA].Retu);
             spd1_Main = L_Spd;
 
             L_Spd = spd1_Main;
-            L_PriHanMnk = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.PRI_HAN_MNK].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.PRI_HAN_MNK].Retu);
+            L_PriHanMnk = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.PRI_HAN_MNK].Dan, m_SpdInfo.Fld[(int)fldId.PRI_HAN_MNK].Retu);
             spd1_Main = L_Spd;
 
             L_Spd = spd1_Main;
-            L_PriKanMnk = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.PRI_KAN_MNK].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.PRI_KAN_MNK].Retu);
+            L_PriKanMnk = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.PRI_KAN_MNK].Dan, m_SpdInfo.Fld[(int)fldId.PRI_KAN_MNK].Retu);
             spd1_Main = L_Spd;
 
             // 電区分コードがC10の場合のみ処理
@@ -620,7 +620,7 @@ namespace MiteRio {
                 //-----------------------------------------
                 L_Henkousyo = false;
                 L_Spd = spd1_Main;
-                SpdComm.SetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.GTANKA].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.GTANKA].Retu, L_KouTanka, ref L_Henkousyo);
+                SpdComm.SetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.GTANKA].Dan, m_SpdInfo.Fld[(int)fldId.GTANKA].Retu, L_KouTanka, ref L_Henkousyo);
                 spd1_Main = L_Spd;
 
                 //-----------------------------------------
@@ -628,7 +628,7 @@ namespace MiteRio {
                 //-----------------------------------------
                 L_Henkousyo = false;
                 L_Spd = spd1_Main;
-                SpdComm.SetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)enmSpdIdx_FK01.GENKA_KIN].Dan, m_SpdInfo.Fld[(int)enmSpdIdx_FK01.GENKA_KIN].Retu, L_Genka, ref L_Henkousyo);
+                SpdComm.SetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)fldId.GENKA_KIN].Dan, m_SpdInfo.Fld[(int)fldId.GENKA_KIN].Retu, L_Genka, ref L_Henkousyo);
                 spd1_Main = L_Spd;
 
 

@@ -27,17 +27,17 @@ namespace MiteRio
             {
                 FarPoint.Win.Spread.SheetView WW_Spd = spd1_Main;
 
-                WW_SURYO = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.SURYO].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.SURYO].Retu);
-                WW_JURYO = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.JURYO].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.JURYO].Retu);
-                WW_SHI_KNG_HSU_FL = SpdComm.GetCellValue_String(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.SHI_KNG_HSU_FL].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.SHI_KNG_HSU_FL].Retu);
-                WW_GEN_TANKA = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.GEN_TANKA].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.GEN_TANKA].Retu);
+                WW_SURYO = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.SURYO].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.SURYO].Retu);
+                WW_JURYO = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.JURYO].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.JURYO].Retu);
+                WW_SHI_KNG_HSU_FL = SpdComm.GetCellValue_String(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.SHI_KNG_HSU_FL].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.SHI_KNG_HSU_FL].Retu);
+                WW_GEN_TANKA = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.GEN_TANKA].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.GEN_TANKA].Retu);
 
                 // The cost side uses its own quantity-or-weight flag (SHI_KNG_HSU_FL), not the
                 // sales-side one, so sales and cost can be priced on different bases. The
                 // customer's flag is passed as the last argument.
                 AutoCalc_Genka(WW_SHI_KNG_HSU_FL, WW_SURYO, WW_JURYO, WW_GEN_TANKA, m_Toksk.KNG_HSU_FL, ref WW_GENKA);
 
-                SpdComm.SetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.GENKA].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.GENKA].Retu, WW_GENKA, ref WW_Dummy);
+                SpdComm.SetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.GENKA].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.GENKA].Retu, WW_GENKA, ref WW_Dummy);
 
                 // WW_Dummy is reported back by SetCellValue_Decimal. The cascade into the cost
                 // amount, and so the totals, depends on it.
@@ -85,18 +85,18 @@ namespace MiteRio
 
                 FarPoint.Win.Spread.SheetView WW_Spd = spd1_Main;
 
-                WW_GENKA = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.GENKA].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.GENKA].Retu);
+                WW_GENKA = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.GENKA].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.GENKA].Retu);
                 // The tax flag is read here but does not affect the values written below.
-                WW_GEN_TAX = SpdComm.GetCellValue_Integer(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.TAX_FL].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.TAX_FL].Retu);
+                WW_GEN_TAX = SpdComm.GetCellValue_Integer(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.TAX_FL].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.TAX_FL].Retu);
 
                 // The cost amount is the cost itself; no tax is added on the cost side.
                 WW_GEN_KIN = WW_GENKA;
                 WW_GEN_KIN_ZEI = 0;
 
                 bool argflg = false;
-                SpdComm.SetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.GEN_KIN].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.GEN_KIN].Retu, WW_GEN_KIN, ref argflg);
+                SpdComm.SetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.GEN_KIN].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.GEN_KIN].Retu, WW_GEN_KIN, ref argflg);
                 bool argflg1 = false;
-                SpdComm.SetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.GEN_KIN_ZEI].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.GEN_KIN_ZEI].Retu, WW_GEN_KIN_ZEI, ref argflg1);
+                SpdComm.SetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.GEN_KIN_ZEI].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.GEN_KIN_ZEI].Retu, WW_GEN_KIN_ZEI, ref argflg1);
 
 
                 // Callers that change many lines pass false and refresh once afterwards.
@@ -161,36 +161,36 @@ namespace MiteRio
                 FarPoint.Win.Spread.SheetView WW_Spd = spd1_Main;
 
                 //区分から裁断のみかどうか取得
-                WW_CutKbn = (FKDef.genmCutTnkKbn)SpdComm.GetCellValue_Integer(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.CUT_TNK_KBN].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.CUT_TNK_KBN].Retu);
+                WW_CutKbn = (FKDef.genmCutTnkKbn)SpdComm.GetCellValue_Integer(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.CUT_TNK_KBN].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.CUT_TNK_KBN].Retu);
 
-                WW_Denku = SpdComm.GetCellValue_String(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.DENKU_CD].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.DENKU_CD].Retu);
+                WW_Denku = SpdComm.GetCellValue_String(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.DENKU_CD].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.DENKU_CD].Retu);
                 // WW_DenIdx indexes m_DenkuMit below, in both the selling-price and the cost-price
                 // sign step. The lookup must yield a valid index for the row's slip type, or those
                 // lines throw and the error box is shown.
                 WW_DenIdx = FK07.FK07_GetDenkuIdx(ref m_DenkuMit, WW_Denku);
 
                 //必要な値を取得する
-                WW_HIN_CD = SpdComm.GetCellValue_String(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.HIN_CD].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.HIN_CD].Retu);
-                WW_SURYO = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.SURYO].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.SURYO].Retu);
-                WW_JURYO = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.JURYO].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.JURYO].Retu);
-                WW_KNG_HSU_FL = SpdComm.GetCellValue_String(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.KNG_HSU_FL].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.KNG_HSU_FL].Retu);
-                WW_TANKA = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.TANKA].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.TANKA].Retu);
-                WW_TAX = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.TAX_FL].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.TAX_FL].Retu);
+                WW_HIN_CD = SpdComm.GetCellValue_String(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.HIN_CD].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.HIN_CD].Retu);
+                WW_SURYO = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.SURYO].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.SURYO].Retu);
+                WW_JURYO = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.JURYO].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.JURYO].Retu);
+                WW_KNG_HSU_FL = SpdComm.GetCellValue_String(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.KNG_HSU_FL].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.KNG_HSU_FL].Retu);
+                WW_TANKA = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.TANKA].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.TANKA].Retu);
+                WW_TAX = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.TAX_FL].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.TAX_FL].Retu);
 
-                WW_TNK_KEISEN_MAEG = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.TNK_KEISEN_MAEG].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.TNK_KEISEN_MAEG].Retu);
-                WW_TNK_KEISEN_UTIG = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.TNK_KEISEN_UTIG].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.TNK_KEISEN_UTIG].Retu);
-                WW_TNK_KEISEN_TSTG = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.TNK_KEISEN_TSTG].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.TNK_KEISEN_TSTG].Retu);
+                WW_TNK_KEISEN_MAEG = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.TNK_KEISEN_MAEG].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.TNK_KEISEN_MAEG].Retu);
+                WW_TNK_KEISEN_UTIG = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.TNK_KEISEN_UTIG].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.TNK_KEISEN_UTIG].Retu);
+                WW_TNK_KEISEN_TSTG = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.TNK_KEISEN_TSTG].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.TNK_KEISEN_TSTG].Retu);
 
-                WW_SIRE_CLAS = SpdComm.GetCellValue_String(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.SIRE_CLAS].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.SIRE_CLAS].Retu);
-                WW_URI_HINSITU = SpdComm.GetCellValue_String(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.URI_HINSITU].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.URI_HINSITU].Retu);
+                WW_SIRE_CLAS = SpdComm.GetCellValue_String(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.SIRE_CLAS].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.SIRE_CLAS].Retu);
+                WW_URI_HINSITU = SpdComm.GetCellValue_String(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.URI_HINSITU].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.URI_HINSITU].Retu);
                 // The cost method picks which pair of columns supplies the cost unit price further
                 // down.
-                var genGenkaHou = (FKDef.genmGenkaHou)SpdComm.GetCellValue_Integer(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.GENKA_HOU].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.GENKA_HOU].Retu);
-                string shiKNG_HSU_FL = SpdComm.GetCellValue_String(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.SHI_KNG_HSU_FL].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.SHI_KNG_HSU_FL].Retu);
-                decimal WW_TNK_KEISEN_APPS = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.TNK_KEISEN_APPS].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.TNK_KEISEN_APPS].Retu);
-                decimal WW_TNK_KEISEN_APPG = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.TNK_KEISEN_APPG].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.TNK_KEISEN_APPG].Retu);
-                decimal WW_END_SIGEN = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.END_SIGEN].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.END_SIGEN].Retu);
-                decimal WW_END_TOKSIGEN = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.END_TOKSIGEN].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.END_TOKSIGEN].Retu);
+                var genGenkaHou = (FKDef.genmGenkaHou)SpdComm.GetCellValue_Integer(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.GENKA_HOU].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.GENKA_HOU].Retu);
+                string shiKNG_HSU_FL = SpdComm.GetCellValue_String(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.SHI_KNG_HSU_FL].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.SHI_KNG_HSU_FL].Retu);
+                decimal WW_TNK_KEISEN_APPS = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.TNK_KEISEN_APPS].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.TNK_KEISEN_APPS].Retu);
+                decimal WW_TNK_KEISEN_APPG = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.TNK_KEISEN_APPG].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.TNK_KEISEN_APPG].Retu);
+                decimal WW_END_SIGEN = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.END_SIGEN].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.END_SIGEN].Retu);
+                decimal WW_END_TOKSIGEN = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.END_TOKSIGEN].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.END_TOKSIGEN].Retu);
 
                 // With PI_GetTanka false, the unit price already in the cell is kept, and only the
                 // amount and cost are recalculated from it.
@@ -241,13 +241,13 @@ namespace MiteRio
                 }
 
                 bool argflg = false;
-                SpdComm.SetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.HAY_TANKA].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.HAY_TANKA].Retu, HAY_TANKA, ref argflg);
+                SpdComm.SetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.HAY_TANKA].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.HAY_TANKA].Retu, HAY_TANKA, ref argflg);
 
                 bool argflg1 = false;
-                SpdComm.SetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.TANKA].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.TANKA].Retu, WW_TANKA, ref argflg1);
+                SpdComm.SetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.TANKA].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.TANKA].Retu, WW_TANKA, ref argflg1);
                 // Here WW_Dummy comes from writing the amount. It alone decides whether tax and
                 // totals are recalculated through SpdInput_On_Kin.
-                SpdComm.SetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.KIN].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.KIN].Retu, WW_KIN, ref WW_Dummy);
+                SpdComm.SetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.KIN].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.KIN].Retu, WW_KIN, ref WW_Dummy);
 
                 //再計算
                 if (WW_Dummy == true)
@@ -262,7 +262,7 @@ namespace MiteRio
                 {
                     // WW_Dummy is reused here and its result is ignored. The cost step below runs
                     // unconditionally.
-                    SpdComm.SetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)genmSpdFld_H.GEN_TANKA].Dan), m_SpdInfo.Fld[(int)genmSpdFld_H.GEN_TANKA].Retu, 0, ref WW_Dummy);
+                    SpdComm.SetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)fldId.GEN_TANKA].Dan), m_SpdInfo.Fld[(int)fldId.GEN_TANKA].Retu, 0, ref WW_Dummy);
                     // True is passed rather than PI_RefreshTotal, so the totals refresh here even
                     // when the caller asked to defer it.
                     SpdInput_On_GenTanka(PI_FirstRow, true);
@@ -302,7 +302,7 @@ namespace MiteRio
 
                     // 原価単価
                     bool argflg2 = false;
-                    SpdComm.SetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.GEN_TANKA].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.GEN_TANKA].Retu, WW_GEN_TNK_KEISEN_APP, ref argflg2);
+                    SpdComm.SetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.GEN_TANKA].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.GEN_TANKA].Retu, WW_GEN_TNK_KEISEN_APP, ref argflg2);
 
                     // 原価単価を再計算
                     SpdInput_On_GenTanka(PI_FirstRow, true);
@@ -359,25 +359,25 @@ namespace MiteRio
                 FarPoint.Win.Spread.SheetView WW_Spd = spd1_Main;
 
                 //区分から裁断のみかどうか取得
-                WW_CutKbn = (FKDef.genmCutTnkKbn)SpdComm.GetCellValue_Integer(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.CUT_TNK_KBN].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.CUT_TNK_KBN].Retu);
+                WW_CutKbn = (FKDef.genmCutTnkKbn)SpdComm.GetCellValue_Integer(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.CUT_TNK_KBN].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.CUT_TNK_KBN].Retu);
 
-                WW_Denku = SpdComm.GetCellValue_String(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.DENKU_CD].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.DENKU_CD].Retu);
+                WW_Denku = SpdComm.GetCellValue_String(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.DENKU_CD].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.DENKU_CD].Retu);
                 WW_DenIdx = FK07.FK07_GetDenkuIdx(ref m_DenkuMit, WW_Denku);
 
                 //必要な値を取得する
-                WW_HIN_CD = SpdComm.GetCellValue_String(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.HIN_CD].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.HIN_CD].Retu);
-                WW_SURYO = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.SURYO].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.SURYO].Retu);
-                WW_JURYO = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.JURYO].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.JURYO].Retu);
-                WW_KNG_HSU_FL = SpdComm.GetCellValue_String(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.KNG_HSU_FL].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.KNG_HSU_FL].Retu);
-                WW_TANKA = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.TANKA].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.TANKA].Retu);
-                WW_TAX = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.TAX_FL].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.TAX_FL].Retu);
+                WW_HIN_CD = SpdComm.GetCellValue_String(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.HIN_CD].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.HIN_CD].Retu);
+                WW_SURYO = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.SURYO].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.SURYO].Retu);
+                WW_JURYO = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.JURYO].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.JURYO].Retu);
+                WW_KNG_HSU_FL = SpdComm.GetCellValue_String(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.KNG_HSU_FL].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.KNG_HSU_FL].Retu);
+                WW_TANKA = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.TANKA].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.TANKA].Retu);
+                WW_TAX = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.TAX_FL].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.TAX_FL].Retu);
 
-                WW_TNK_KEISEN_MAEG = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.TNK_KEISEN_MAEG].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.TNK_KEISEN_MAEG].Retu);
-                WW_TNK_KEISEN_UTIG = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.TNK_KEISEN_UTIG].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.TNK_KEISEN_UTIG].Retu);
-                WW_TNK_KEISEN_TSTG = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.TNK_KEISEN_TSTG].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.TNK_KEISEN_TSTG].Retu);
+                WW_TNK_KEISEN_MAEG = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.TNK_KEISEN_MAEG].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.TNK_KEISEN_MAEG].Retu);
+                WW_TNK_KEISEN_UTIG = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.TNK_KEISEN_UTIG].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.TNK_KEISEN_UTIG].Retu);
+                WW_TNK_KEISEN_TSTG = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.TNK_KEISEN_TSTG].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.TNK_KEISEN_TSTG].Retu);
 
-                WW_SIRE_CLAS = SpdComm.GetCellValue_String(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.SIRE_CLAS].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.SIRE_CLAS].Retu);
-                WW_URI_HINSITU = SpdComm.GetCellValue_String(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.URI_HINSITU].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.URI_HINSITU].Retu);
+                WW_SIRE_CLAS = SpdComm.GetCellValue_String(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.SIRE_CLAS].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.SIRE_CLAS].Retu);
+                WW_URI_HINSITU = SpdComm.GetCellValue_String(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.URI_HINSITU].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.URI_HINSITU].Retu);
 
                 if (PI_GetTanka == true)
                 {
@@ -422,10 +422,10 @@ namespace MiteRio
                 }
 
                 bool argflg = false;
-                SpdComm.SetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.HAY_TANKA].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.HAY_TANKA].Retu, HAY_TANKA, ref argflg);
+                SpdComm.SetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.HAY_TANKA].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.HAY_TANKA].Retu, HAY_TANKA, ref argflg);
                 bool argflg1 = false;
-                SpdComm.SetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.TANKA].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.TANKA].Retu, WW_TANKA, ref argflg1);
-                SpdComm.SetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.KIN].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.KIN].Retu, WW_KIN, ref WW_Dummy);
+                SpdComm.SetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.TANKA].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.TANKA].Retu, WW_TANKA, ref argflg1);
+                SpdComm.SetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.KIN].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.KIN].Retu, WW_KIN, ref WW_Dummy);
 
                 //再計算
                 if (WW_Dummy == true)
@@ -469,16 +469,16 @@ namespace MiteRio
             {
                 FarPoint.Win.Spread.SheetView WW_Spd = spd1_Main;
 
-                WW_SURYO = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.SURYO].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.SURYO].Retu);
-                WW_JURYO = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.JURYO].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.JURYO].Retu);
-                WW_KNG_HSU_FL = SpdComm.GetCellValue_String(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.KNG_HSU_FL].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.KNG_HSU_FL].Retu);
-                WW_TANKA = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.TANKA].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.TANKA].Retu);
+                WW_SURYO = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.SURYO].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.SURYO].Retu);
+                WW_JURYO = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.JURYO].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.JURYO].Retu);
+                WW_KNG_HSU_FL = SpdComm.GetCellValue_String(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.KNG_HSU_FL].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.KNG_HSU_FL].Retu);
+                WW_TANKA = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.TANKA].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.TANKA].Retu);
 
                 // The customer's flag is passed alongside the line's quantity-or-weight flag, as
                 // in the other amount calculations.
                 AutoCalc_Kin(WW_KNG_HSU_FL, WW_SURYO, WW_JURYO, WW_TANKA, m_Toksk.KNG_HSU_FL, ref WW_KIN);
 
-                SpdComm.SetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.KIN].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.KIN].Retu, WW_KIN, ref WW_Dummy);
+                SpdComm.SetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.KIN].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.KIN].Retu, WW_KIN, ref WW_Dummy);
 
                 //再計算
                 if (WW_Dummy == true)
@@ -521,17 +521,17 @@ namespace MiteRio
 
                 FarPoint.Win.Spread.SheetView WW_Spd = spd1_Main;
 
-                WW_KIN = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.KIN].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.KIN].Retu);
-                WW_TAX = SpdComm.GetCellValue_Integer(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.TAX_FL].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.TAX_FL].Retu);
+                WW_KIN = SpdComm.GetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.KIN].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.KIN].Retu);
+                WW_TAX = SpdComm.GetCellValue_Integer(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.TAX_FL].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.TAX_FL].Retu);
 
                 // Both outputs start at zero and are written back even if AutoCalc_LineZei leaves
                 // them unchanged.
                 AutoCalc_LineZei(WW_KIN, m_Target.TAX_PROC_FL, m_Toksk.TAX_HSU_FL, WW_TAX, ref WW_KIN_ZEI, ref WW_ZEI_KIN);
 
                 bool argflg = false;
-                SpdComm.SetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.ZEI_KIN].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.ZEI_KIN].Retu, WW_KIN_ZEI, ref argflg);
+                SpdComm.SetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.ZEI_KIN].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.ZEI_KIN].Retu, WW_KIN_ZEI, ref argflg);
                 bool argflg1 = false;
-                SpdComm.SetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.KIN_ZEI].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.genmSpdFld_H.KIN_ZEI].Retu, WW_ZEI_KIN, ref argflg1);
+                SpdComm.SetCellValue_Decimal(ref WW_Spd, (PI_FirstRow + m_SpdInfo.Fld[(int)FRM_D01_001.fldId.KIN_ZEI].Dan), m_SpdInfo.Fld[(int)FRM_D01_001.fldId.KIN_ZEI].Retu, WW_ZEI_KIN, ref argflg1);
 
                 // Refreshing here keeps the totals in step with every amount change, unless the
                 // caller batches several lines.

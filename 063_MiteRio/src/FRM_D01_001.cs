@@ -138,59 +138,59 @@ namespace MiteRio
 				PO_ErrMsg = "";
 
 				// C01 チェックボックス
-				if (SpdComm.AddNamedStyle_CheckBox(ref spd1, C_STYLENAME_CHK, ref PO_ErrMsg) != 0)
+				if (SpdComm.AddNamedStyle_CheckBox(ref _spd1, C_STYLENAME_CHK, ref PO_ErrMsg) != 0)
 				{
 					return functionReturnValue;
 				}
 				// C02 テキスト
-				if (SpdComm.AddNamedStyle_Text(ref spd1, C_STYLENAME_TEXT, ref PO_ErrMsg) != 0)
+				if (SpdComm.AddNamedStyle_Text(ref _spd1, C_STYLENAME_TEXT, ref PO_ErrMsg) != 0)
 				{
 					return functionReturnValue;
 				}
 
-				if (SpdComm.AddNamedStyle_Text(ref spd1, C_STYLENAME_TEXT_MID, ref PO_ErrMsg, iHalign: CellHorizontalAlignment.Center) != 0)
+				if (SpdComm.AddNamedStyle_Text(ref _spd1, C_STYLENAME_TEXT_MID, ref PO_ErrMsg, iHalign: CellHorizontalAlignment.Center) != 0)
 				{
 					return functionReturnValue;
 				}
 
-				if (SpdComm.AddNamedStyle_Text(ref spd1, C_STYLENAME_TEXT_RIGHT, ref PO_ErrMsg, iHalign: CellHorizontalAlignment.Right) != 0)
+				if (SpdComm.AddNamedStyle_Text(ref _spd1, C_STYLENAME_TEXT_RIGHT, ref PO_ErrMsg, iHalign: CellHorizontalAlignment.Right) != 0)
 				{
 					return functionReturnValue;
 				}
 				// C03 日付・時刻型
-				if (SpdComm.AddNamedStyle_DateTime(ref spd1, C_STYLENAME_YMD, ref PO_ErrMsg, DateFmt: DateTimeFormat.ShortDate) != 0)
+				if (SpdComm.AddNamedStyle_DateTime(ref _spd1, C_STYLENAME_YMD, ref PO_ErrMsg, DateFmt: DateTimeFormat.ShortDate) != 0)
 				{
 					return functionReturnValue;
 				}
 				// C04 通貨型
-				if (SpdComm.AddNamedStyle_Currency(ref spd1, C_STYLENAME_KIN, 0, -999999999.0, 9999999999.0, true, ref PO_ErrMsg, iHalign: FarPoint.Win.Spread.CellHorizontalAlignment.Right) != 0)
+				if (SpdComm.AddNamedStyle_Currency(ref _spd1, C_STYLENAME_KIN, 0, -999999999.0, 9999999999.0, true, ref PO_ErrMsg, iHalign: FarPoint.Win.Spread.CellHorizontalAlignment.Right) != 0)
 				{
 					return functionReturnValue;
 				}
 
 				// The integer styles cap at 999999999, unlike the amount style, which allows up to
 				// 9999999999.
-				if (SpdComm.AddNamedStyle_Currency(ref spd1, C_STYLENAME_INTEGER, 0, -999999999.0, 999999999.0, false, ref PO_ErrMsg, iHalign: FarPoint.Win.Spread.CellHorizontalAlignment.Right) != 0)
+				if (SpdComm.AddNamedStyle_Currency(ref _spd1, C_STYLENAME_INTEGER, 0, -999999999.0, 999999999.0, false, ref PO_ErrMsg, iHalign: FarPoint.Win.Spread.CellHorizontalAlignment.Right) != 0)
 				{
 					return functionReturnValue;
 				}
 
-				if (SpdComm.AddNamedStyle_Currency(ref spd1, C_STYLENAME_INTEGER_MID, 0, -999999999.0, 999999999.0, false, ref PO_ErrMsg, iHalign: CellHorizontalAlignment.Center) != 0)
+				if (SpdComm.AddNamedStyle_Currency(ref _spd1, C_STYLENAME_INTEGER_MID, 0, -999999999.0, 999999999.0, false, ref PO_ErrMsg, iHalign: CellHorizontalAlignment.Center) != 0)
 				{
 					return functionReturnValue;
 				}
 
-				if (SpdComm.AddNamedStyle_Currency(ref spd1, C_STYLENAME_SUR, FK01.gKetaSUR_SYOSU_DISP, -9999999.0, 9999999.0, true, ref PO_ErrMsg, iHalign: FarPoint.Win.Spread.CellHorizontalAlignment.Right) != 0)
+				if (SpdComm.AddNamedStyle_Currency(ref _spd1, C_STYLENAME_SUR, FK01.gKetaSUR_SYOSU_DISP, -9999999.0, 9999999.0, true, ref PO_ErrMsg, iHalign: FarPoint.Win.Spread.CellHorizontalAlignment.Right) != 0)
 				{
 					return functionReturnValue;
 				}
 
-				if (SpdComm.AddNamedStyle_Currency(ref spd1, C_STYLENAME_JUR, FK01.gKetaJUR_SYOSU_DISP, -9999999.0, 9999999.0, true, ref PO_ErrMsg, iHalign: FarPoint.Win.Spread.CellHorizontalAlignment.Right) != 0)
+				if (SpdComm.AddNamedStyle_Currency(ref _spd1, C_STYLENAME_JUR, FK01.gKetaJUR_SYOSU_DISP, -9999999.0, 9999999.0, true, ref PO_ErrMsg, iHalign: FarPoint.Win.Spread.CellHorizontalAlignment.Right) != 0)
 				{
 					return functionReturnValue;
 				}
 
-				if (SpdComm.AddNamedStyle_Currency(ref spd1, C_STYLENAME_NAGASA, FK01.gKetaNAGASA_SYOSU_DISP, -9999999.0, 9999999.0, true, ref PO_ErrMsg, iHalign: FarPoint.Win.Spread.CellHorizontalAlignment.Right) != 0)
+				if (SpdComm.AddNamedStyle_Currency(ref _spd1, C_STYLENAME_NAGASA, FK01.gKetaNAGASA_SYOSU_DISP, -9999999.0, 9999999.0, true, ref PO_ErrMsg, iHalign: FarPoint.Win.Spread.CellHorizontalAlignment.Right) != 0)
 				{
 					return functionReturnValue;
 				}
@@ -206,38 +206,38 @@ namespace MiteRio
 				decimal max_value;
 				min_value = -9999999;
 				max_value = 9999999;
-				if (SpdComm.AddNamedStyle_Currency(ref spd1, C_STYLENAME_JYU_SUR, ketamax, Convert.ToDouble(min_value), Convert.ToDouble(max_value), true, ref PO_ErrMsg, iHalign: FarPoint.Win.Spread.CellHorizontalAlignment.Right) != 0)
+				if (SpdComm.AddNamedStyle_Currency(ref _spd1, C_STYLENAME_JYU_SUR, ketamax, Convert.ToDouble(min_value), Convert.ToDouble(max_value), true, ref PO_ErrMsg, iHalign: FarPoint.Win.Spread.CellHorizontalAlignment.Right) != 0)
 				{
 					return functionReturnValue;
 				}
 
-				if (SpdComm.AddNamedStyle_Currency(ref spd1, C_STYLENAME_TANKA, FK01.gKetaTANKA_SYOSU_DISP, -999999999.0, 999999999.0, true, ref PO_ErrMsg, iHalign: FarPoint.Win.Spread.CellHorizontalAlignment.Right) != 0)
+				if (SpdComm.AddNamedStyle_Currency(ref _spd1, C_STYLENAME_TANKA, FK01.gKetaTANKA_SYOSU_DISP, -999999999.0, 999999999.0, true, ref PO_ErrMsg, iHalign: FarPoint.Win.Spread.CellHorizontalAlignment.Right) != 0)
 				{
 					return functionReturnValue;
 				}
 
 				// Dimension-style cells accept only non-negative values, up to 999999.99.
-				if (SpdComm.AddNamedStyle_Currency(ref spd1, C_STYLENAME_SUNPOU, 2, 0.0, 999999.99, true, ref PO_ErrMsg, iHalign: FarPoint.Win.Spread.CellHorizontalAlignment.Right) != 0)
+				if (SpdComm.AddNamedStyle_Currency(ref _spd1, C_STYLENAME_SUNPOU, 2, 0.0, 999999.99, true, ref PO_ErrMsg, iHalign: FarPoint.Win.Spread.CellHorizontalAlignment.Right) != 0)
 				{
 					return functionReturnValue;
 				}
 
-				if (SpdComm.AddNamedStyle_Currency(ref spd1, C_STYLENAME_HIJYU, 6, 0.0, 9999.999999, true, ref PO_ErrMsg, iHalign: FarPoint.Win.Spread.CellHorizontalAlignment.Right) != 0)
+				if (SpdComm.AddNamedStyle_Currency(ref _spd1, C_STYLENAME_HIJYU, 6, 0.0, 9999.999999, true, ref PO_ErrMsg, iHalign: FarPoint.Win.Spread.CellHorizontalAlignment.Right) != 0)
 				{
 					return functionReturnValue;
 				}
 
-				if (SpdComm.AddNamedStyle_Currency(ref spd1, C_STYLENAME_METUKE, 3, 0.0, 9.999, true, ref PO_ErrMsg, iHalign: FarPoint.Win.Spread.CellHorizontalAlignment.Right) != 0)
+				if (SpdComm.AddNamedStyle_Currency(ref _spd1, C_STYLENAME_METUKE, 3, 0.0, 9.999, true, ref PO_ErrMsg, iHalign: FarPoint.Win.Spread.CellHorizontalAlignment.Right) != 0)
 				{
 					return functionReturnValue;
 				}
 
-				if (SpdComm.AddNamedStyle_Currency(ref spd1, C_STYLENAME_TANIJUR, 6, 0.0, 999999.999999, true, ref PO_ErrMsg, iHalign: FarPoint.Win.Spread.CellHorizontalAlignment.Right) != 0)
+				if (SpdComm.AddNamedStyle_Currency(ref _spd1, C_STYLENAME_TANIJUR, 6, 0.0, 999999.999999, true, ref PO_ErrMsg, iHalign: FarPoint.Win.Spread.CellHorizontalAlignment.Right) != 0)
 				{
 					return functionReturnValue;
 				}
 
-				if (SpdComm.AddNamedStyle_Currency(ref spd1, C_STYLENAME_KOUSA, 3, 0.0, 9.999, true, ref PO_ErrMsg, iHalign: FarPoint.Win.Spread.CellHorizontalAlignment.Right) != 0)
+				if (SpdComm.AddNamedStyle_Currency(ref _spd1, C_STYLENAME_KOUSA, 3, 0.0, 9.999, true, ref PO_ErrMsg, iHalign: FarPoint.Win.Spread.CellHorizontalAlignment.Right) != 0)
 				{
 					return functionReturnValue;
 				}
@@ -366,7 +366,7 @@ namespace MiteRio
 							// The item code cell spans 4 columns when the third dimension is in
 							// use, otherwise 6. This changes ColCnt_Dsp and therefore where hidden
 							// fields begin.
-							if (FK01.gunyUSE_SUNPOU_3 == FKDef.unyUSE_SUNPOU.Use)
+							if (FK01.gunyUSE_SUNPOU_3 == FKDef.genmKyokaKbn.Ari)
 							{
 								With_1.ColSpan = 4;
 							}

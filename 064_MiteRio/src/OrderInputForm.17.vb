@@ -396,6 +396,7 @@ Partial Public Class OrderInputForm
 		Dim typRuikeiSum_Gen As New FK11.gtypFK11RuikeiSum
 		Dim typRuikeiSum_Moto As New FK11.gtypFK11RuikeiSum
 		Dim decNyukoHtuSur As Decimal = 0
+		Dim decZanNagasa As Decimal = 0   ' 残長さ（使わない）
 		Dim decNyukoHtuJur As Decimal = 0
 		Dim decSyukoJyuSur As Decimal = 0
 		Dim decSyukoJyuJur As Decimal = 0
@@ -456,12 +457,12 @@ Partial Public Class OrderInputForm
 
 			' The due date is given as both date arguments of GetHtuZanSur.
 			If FK11.GetHtuZanSur(PI_SoukoCd, PI_HinCd, PI_Sunpou1, PI_Sunpou2, PI_Sunpou3, PI_Sunpou4,
-									strMeisaiNoukiYmd, strMeisaiNoukiYmd, decNyukoHtuSur, decNyukoHtuJur, , PO_ErrMsg, 0, 0) < 0 Then
+									strMeisaiNoukiYmd, strMeisaiNoukiYmd, decNyukoHtuSur, decNyukoHtuJur, decZanNagasa, PO_ErrMsg, 0, 0) < 0 Then
 				Exit Function
 			End If
 
 			If FK11.GetJyuZanSur(PI_SoukoCd, PI_HinCd, PI_Sunpou1, PI_Sunpou2, PI_Sunpou3, PI_Sunpou4,
-									decSyukoJyuSur, decSyukoJyuJur, , PO_ErrMsg, intJDataNo, 0) < 0 Then
+									decSyukoJyuSur, decSyukoJyuJur, decZanNagasa, PO_ErrMsg, intJDataNo, 0) < 0 Then
 				Exit Function
 			End If
 

@@ -46,19 +46,19 @@ Partial Public Class OrderInputForm
             With m_SpdInfo
 
                 '伝票区分
-                WW_DenpyouKbn = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XHSU_DENP_KBN).Dan, .Fld(SpreadFieldId.XHSU_DENP_KBN).Retu)
+                WW_DenpyouKbn = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.DENKU_CD).Dan, .Fld(SpreadFieldId.DENKU_CD).Retu)
 
                 WW_DenkuIdx = FK07.FK07_GetDenkuIdx(m_DenkuJyu, WW_DenpyouKbn)
 
-                WW_Ryou = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XEDT_SUR_RYOU).Dan, .Fld(SpreadFieldId.XEDT_SUR_RYOU).Retu)
+                WW_Ryou = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.SUR).Dan, .Fld(SpreadFieldId.SUR).Retu)
 
-                WW_Jur = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XEDT_JUR).Dan, .Fld(SpreadFieldId.XEDT_JUR).Retu)
+                WW_Jur = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.JUR).Dan, .Fld(SpreadFieldId.JUR).Retu)
 
-                WW_JyutyuBango = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XHSU_JYUTYU_BANGO).Dan, .Fld(SpreadFieldId.XHSU_JYUTYU_BANGO).Retu)
+                WW_JyutyuBango = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.JMEI_SEQ).Dan, .Fld(SpreadFieldId.JMEI_SEQ).Retu)
 
-                WW_DenpyouBango = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XHSU_DENPYOU_BANGO).Dan, .Fld(SpreadFieldId.XHSU_DENPYOU_BANGO).Retu)
+                WW_DenpyouBango = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.MDATA_NO).Dan, .Fld(SpreadFieldId.MDATA_NO).Retu)
 
-                WW_DenGyouNo = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XHSU_DEN_GYOU_NO).Dan, .Fld(SpreadFieldId.XHSU_DEN_GYOU_NO).Retu)
+                WW_DenGyouNo = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.HDATA_NO).Dan, .Fld(SpreadFieldId.HDATA_NO).Retu)
 
                 '課税区分
                 WW_HilohoKbn = Trim(PI_HinStruct.KAZEI_URICD)
@@ -66,122 +66,122 @@ Partial Public Class OrderInputForm
                 ' same item can get a different rate on another date.
                 WW_Kazeiritsu = FK14_GetZeirit(m_KazeiAll, WW_HilohoKbn, m_KjnDate.TaxKjnYmd)
 
-                WW_cutTnkKbn = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XCBO_CUT_TNK_KBN).Dan, .Fld(SpreadFieldId.XCBO_CUT_TNK_KBN).Retu), genmCutTnkKbn)
+                WW_cutTnkKbn = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.CUT_KBN).Dan, .Fld(SpreadFieldId.CUT_KBN).Retu), genmCutTnkKbn)
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XEDT_SUNPOU_1).Dan, .Fld(SpreadFieldId.XEDT_SUNPOU_1).Retu, PI_HinStruct.SUNPOU_1)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XEDT_SUNPOU_2).Dan, .Fld(SpreadFieldId.XEDT_SUNPOU_2).Retu, PI_HinStruct.SUNPOU_2)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.SUNPOU_1).Dan, .Fld(SpreadFieldId.SUNPOU_1).Retu, PI_HinStruct.SUNPOU_1)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.SUNPOU_2).Dan, .Fld(SpreadFieldId.SUNPOU_2).Retu, PI_HinStruct.SUNPOU_2)
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XEDT_SUNPOU_3).Dan, .Fld(SpreadFieldId.XEDT_SUNPOU_3).Retu, PI_HinStruct.SUNPOU_3)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.SUNPOU_3).Dan, .Fld(SpreadFieldId.SUNPOU_3).Retu, PI_HinStruct.SUNPOU_3)
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XEDT_SUNPOU_4).Dan, .Fld(SpreadFieldId.XEDT_SUNPOU_4).Retu, PI_HinStruct.SUNPOU_4)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.SUNPOU_4).Dan, .Fld(SpreadFieldId.SUNPOU_4).Retu, PI_HinStruct.SUNPOU_4)
 
                 ' The prices and amounts below are zeroed so that nothing from the item previously
                 ' on this line remains before the new values are worked out.
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XEDT_SUR_TNK).Dan, .Fld(SpreadFieldId.XEDT_SUR_TNK).Retu, 0)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XEDT_JUR_TNK).Dan, .Fld(SpreadFieldId.XEDT_JUR_TNK).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.KOUSA_1_P).Dan, .Fld(SpreadFieldId.KOUSA_1_P).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.KOUSA_1_N).Dan, .Fld(SpreadFieldId.KOUSA_1_N).Retu, 0)
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XEDT_SUR_GEN_TNK).Dan, .Fld(SpreadFieldId.XEDT_SUR_GEN_TNK).Retu, 0)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XEDT_SUR_GEN_KIN).Dan, .Fld(SpreadFieldId.XEDT_SUR_GEN_KIN).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.KOUSA_2_P).Dan, .Fld(SpreadFieldId.KOUSA_2_P).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.KOUSA_2_N).Dan, .Fld(SpreadFieldId.KOUSA_2_N).Retu, 0)
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XEDT_JUR_GEN_TNK).Dan, .Fld(SpreadFieldId.XEDT_JUR_GEN_TNK).Retu, 0)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XEDT_JUR_GEN_KIN).Dan, .Fld(SpreadFieldId.XEDT_JUR_GEN_KIN).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.KOUSA_3_P).Dan, .Fld(SpreadFieldId.KOUSA_3_P).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.KOUSA_3_N).Dan, .Fld(SpreadFieldId.KOUSA_3_N).Retu, 0)
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XEDT_SUR_URIKIN_KAZEI).Dan, .Fld(SpreadFieldId.XEDT_SUR_URIKIN_KAZEI).Retu, 0)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XEDT_JUR_URIKIN_KAZEI).Dan, .Fld(SpreadFieldId.XEDT_JUR_URIKIN_KAZEI).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.KOUSA_4_P).Dan, .Fld(SpreadFieldId.KOUSA_4_P).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.KOUSA_4_N).Dan, .Fld(SpreadFieldId.KOUSA_4_N).Retu, 0)
 
                 '商品名
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XEDT_HIN_NM).Dan, .Fld(SpreadFieldId.XEDT_HIN_NM).Retu, Trim(PI_HinStruct.HIN_NM))
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.HIN_NM1).Dan, .Fld(SpreadFieldId.HIN_NM1).Retu, Trim(PI_HinStruct.HIN_NM))
                 '商品名2
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XEDT_HIN_NM2).Dan, .Fld(SpreadFieldId.XEDT_HIN_NM2).Retu, Trim(PI_HinStruct.HIN_NM2))
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.KIKAKU).Dan, .Fld(SpreadFieldId.KIKAKU).Retu, Trim(PI_HinStruct.HIN_NM2))
 
                 ' Warehouse and delivery date are cleared for every slip type. They are filled
                 ' again further down only for slip types 410 and 420.
                 If gunyUSE_SOUKO = genmKyokaKbn.Ari Then
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XEDT_SOUKO_CD).Dan, .Fld(SpreadFieldId.XEDT_SOUKO_CD).Retu, "")
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XNAE_SOUKO).Dan, .Fld(SpreadFieldId.XNAE_SOUKO).Retu, "")
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.SOUKO_CD).Dan, .Fld(SpreadFieldId.SOUKO_CD).Retu, "")
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.SOUKO_RM).Dan, .Fld(SpreadFieldId.SOUKO_RM).Retu, "")
 
                 End If
 
                 If gkinoJYU_USE_NOUKIMEISAI = True Then
-                    SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XEDT_NOU_KI).Dan, .Fld(SpreadFieldId.XEDT_NOU_KI).Retu, "")
+                    SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.NOUKI_YMD).Dan, .Fld(SpreadFieldId.NOUKI_YMD).Retu, "")
                 End If
 
 
                 '数量　納品書の数量（符号は付かない）×コード登録の符号
                 WW_Ryou = System.Math.Abs(WW_Ryou) * m_DenkuJyu(WW_DenkuIdx).SUR_FUGO
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XEDT_SUR_RYOU).Dan, .Fld(SpreadFieldId.XEDT_SUR_RYOU).Retu, WW_Ryou)
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XEDT_SUR_TANI).Dan, .Fld(SpreadFieldId.XEDT_SUR_TANI).Retu, Trim(PI_HinStruct.SUR_TANI_NM))
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.SUR).Dan, .Fld(SpreadFieldId.SUR).Retu, WW_Ryou)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.SUR_TANI_NM).Dan, .Fld(SpreadFieldId.SUR_TANI_NM).Retu, Trim(PI_HinStruct.SUR_TANI_NM))
 
                 '単位重量
                 AutoCalc_TaniJur(PI_HinStruct.SUNPOU_1, PI_HinStruct.SUNPOU_2, PI_HinStruct.SUNPOU_3, PI_HinStruct.SUNPOU_4, PI_HinStruct.HIJYU, PI_HinStruct.METUKE _
                                  , 0, PI_HinStruct.JUR_KEI_FL, genmLotFl.Normal, PI_HinStruct.TANI_JUR)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XEDT_TAN_JUR).Dan, .Fld(SpreadFieldId.XEDT_TAN_JUR).Retu, PI_HinStruct.TANI_JUR)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.TANI_JUR).Dan, .Fld(SpreadFieldId.TANI_JUR).Retu, PI_HinStruct.TANI_JUR)
 
                 '重量　数量（符号は付かない）×単位重量
                 AutoCalc_Jur(PI_HinStruct.JUR_KEI_FL, WW_TaniJur, PI_HinStruct.SUNPOU_4, WW_Ryou, PI_HinStruct.JUR_HSU_FL, WW_Jur)
 
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XEDT_JUR).Dan, .Fld(SpreadFieldId.XEDT_JUR).Retu, WW_Jur)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.JUR).Dan, .Fld(SpreadFieldId.JUR).Retu, WW_Jur)
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XEDT_BARA_HINMEI_KINGAKU).Dan, .Fld(SpreadFieldId.XEDT_BARA_HINMEI_KINGAKU).Retu, 0)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XEDT_BARA_HINMEI_KINGAKU_TAX).Dan, .Fld(SpreadFieldId.XEDT_BARA_HINMEI_KINGAKU_TAX).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.KIN).Dan, .Fld(SpreadFieldId.KIN).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.ZEI).Dan, .Fld(SpreadFieldId.ZEI).Retu, 0)
 
 
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XCBO_TAN_FKB).Dan, .Fld(SpreadFieldId.XCBO_TAN_FKB).Retu, Trim(PI_HinStruct.G_TANKA_KBN))
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.G_TANKA_KBN).Dan, .Fld(SpreadFieldId.G_TANKA_KBN).Retu, Trim(PI_HinStruct.G_TANKA_KBN))
 
                 '単価　納品の単価（符号は付かない）
                 WW_TanKiBase = 0
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XEDT_GEN_TANKA).Dan, .Fld(SpreadFieldId.XEDT_GEN_TANKA).Retu, WW_TanKiBase)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XEDT_UR_TANKA).Dan, .Fld(SpreadFieldId.XEDT_UR_TANKA).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.GENTANKA).Dan, .Fld(SpreadFieldId.GENTANKA).Retu, WW_TanKiBase)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.GENKA).Dan, .Fld(SpreadFieldId.GENKA).Retu, 0)
 
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XCBO_TANKA_KBN).Dan, .Fld(SpreadFieldId.XCBO_TANKA_KBN).Retu, Trim(PI_HinStruct.TANKA_KBN))
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.TANKA_KBN).Dan, .Fld(SpreadFieldId.TANKA_KBN).Retu, Trim(PI_HinStruct.TANKA_KBN))
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XEDT_TAN_KIN).Dan, .Fld(SpreadFieldId.XEDT_TAN_KIN).Retu, 0)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XEDT_TAN_KIN_NUKI).Dan, .Fld(SpreadFieldId.XEDT_TAN_KIN_NUKI).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.TANKA).Dan, .Fld(SpreadFieldId.TANKA).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.ZEIOFF).Dan, .Fld(SpreadFieldId.ZEIOFF).Retu, 0)
 
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XEDT_SIRSK_CD).Dan, .Fld(SpreadFieldId.XEDT_SIRSK_CD).Retu, Trim(PI_HinStruct.SIRSK_CD))
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XNAE_SIRSK).Dan, .Fld(SpreadFieldId.XNAE_SIRSK).Retu, Trim(PI_HinStruct.SIRSK_RM))
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.SIRSK_CD).Dan, .Fld(SpreadFieldId.SIRSK_CD).Retu, Trim(PI_HinStruct.SIRSK_CD))
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.SIRSK_RM).Dan, .Fld(SpreadFieldId.SIRSK_RM).Retu, Trim(PI_HinStruct.SIRSK_RM))
 
-                SpdComm.SetCellValue_Boolean(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XCHK_JYU_DEN_FL).Dan, .Fld(SpreadFieldId.XCHK_JYU_DEN_FL).Retu, False)
+                SpdComm.SetCellValue_Boolean(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.CHOKUSO_FL).Dan, .Fld(SpreadFieldId.CHOKUSO_FL).Retu, False)
 
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XEDT_SIHA_HIN_SYU_CD).Dan, .Fld(SpreadFieldId.XEDT_SIHA_HIN_SYU_CD).Retu, Trim(PI_HinStruct.HIN_SYU_CD_JYU))
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.HIN_SYU_CD).Dan, .Fld(SpreadFieldId.HIN_SYU_CD).Retu, Trim(PI_HinStruct.HIN_SYU_CD_JYU))
 
                 WW_HinsyuIdx = FK07.FK07_GetHinsyuIdx(m_Hinsyu, Trim(PI_HinStruct.HIN_SYU_CD_JYU))
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XNAE_SIHA_HIN_SYU).Dan, .Fld(SpreadFieldId.XNAE_SIHA_HIN_SYU).Retu, m_Hinsyu(WW_HinsyuIdx).HIN_SYU_RM)
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XHSU_JYUDEN_HINSYU_BNR).Dan, .Fld(SpreadFieldId.XHSU_JYUDEN_HINSYU_BNR).Retu, m_Hinsyu(WW_HinsyuIdx).HIN_SYU_BNR)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.HIN_SYU_RM).Dan, .Fld(SpreadFieldId.HIN_SYU_RM).Retu, m_Hinsyu(WW_HinsyuIdx).HIN_SYU_RM)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.HIN_SYU_BNR).Dan, .Fld(SpreadFieldId.HIN_SYU_BNR).Retu, m_Hinsyu(WW_HinsyuIdx).HIN_SYU_BNR)
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XHSU_HIJYU).Dan, .Fld(SpreadFieldId.XHSU_HIJYU).Retu, PI_HinStruct.HIJYU)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.Kou_HIJYU).Dan, .Fld(SpreadFieldId.Kou_HIJYU).Retu, PI_HinStruct.HIJYU)
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XHSU_METUKE).Dan, .Fld(SpreadFieldId.XHSU_METUKE).Retu, PI_HinStruct.METUKE)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.Hyo_METUKE).Dan, .Fld(SpreadFieldId.Hyo_METUKE).Retu, PI_HinStruct.METUKE)
 
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XEDT_CUT_TNK_KBN).Dan, .Fld(SpreadFieldId.XEDT_CUT_TNK_KBN).Retu, WW_HilohoKbn)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.KAZEI_CD).Dan, .Fld(SpreadFieldId.KAZEI_CD).Retu, WW_HilohoKbn)
 
                 ' The tax name comes from the sales tax table, looked up by the same tax code that
                 ' gave the rate.
                 WW_KazeiIdx = FK07.FK07_GetKazeiIdx(m_KazeiUri, PI_HinStruct.KAZEI_URICD.Trim())
 
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XNAE_KAZEI_KBN).Dan, .Fld(SpreadFieldId.XNAE_KAZEI_KBN).Retu, m_KazeiUri(WW_KazeiIdx).KAZEI_RM)
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XHSU_KAZEI_RITU).Dan, .Fld(SpreadFieldId.XHSU_KAZEI_RITU).Retu, WW_Kazeiritsu)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.KAZEI_RM).Dan, .Fld(SpreadFieldId.KAZEI_RM).Retu, m_KazeiUri(WW_KazeiIdx).KAZEI_RM)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.ZEIRIT).Dan, .Fld(SpreadFieldId.ZEIRIT).Retu, WW_Kazeiritsu)
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XHSU_SUR_DEKIDAKA).Dan, .Fld(SpreadFieldId.XHSU_SUR_DEKIDAKA).Retu, 0)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XHSU_SUR_HASUU).Dan, .Fld(SpreadFieldId.XHSU_SUR_HASUU).Retu, 0)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XHSU_SUR_TUUKA).Dan, .Fld(SpreadFieldId.XHSU_SUR_TUUKA).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.ZEIOFF).Dan, .Fld(SpreadFieldId.ZEIOFF).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.ZEI).Dan, .Fld(SpreadFieldId.ZEI).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.GEN_ZEIOFF).Dan, .Fld(SpreadFieldId.GEN_ZEIOFF).Retu, 0)
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XHSU_JUR_DEKIDAKA).Dan, .Fld(SpreadFieldId.XHSU_JUR_DEKIDAKA).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.GEN_ZEI).Dan, .Fld(SpreadFieldId.GEN_ZEI).Retu, 0)
 
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XEDT_JIGYOU_CD).Dan, .Fld(SpreadFieldId.XEDT_JIGYOU_CD).Retu, Trim(PI_HinStruct.JIGYOU_CD))
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.Hin_JIGYOU_CD).Dan, .Fld(SpreadFieldId.Hin_JIGYOU_CD).Retu, Trim(PI_HinStruct.JIGYOU_CD))
 
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XCBO_JUR_HSU).Dan, .Fld(SpreadFieldId.XCBO_JUR_HSU).Retu, PI_HinStruct.JUR_HSU_FL)
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XCBO_LOT_FL).Dan, .Fld(SpreadFieldId.XCBO_LOT_FL).Retu, PI_HinStruct.LOT_FL)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.Hin_JUR_HSU_FL).Dan, .Fld(SpreadFieldId.Hin_JUR_HSU_FL).Retu, PI_HinStruct.JUR_HSU_FL)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.Hin_LOT_FL).Dan, .Fld(SpreadFieldId.Hin_LOT_FL).Retu, PI_HinStruct.LOT_FL)
 
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XHSU_ZAIKO_YOUHI).Dan, .Fld(SpreadFieldId.XHSU_ZAIKO_YOUHI).Retu, PI_HinStruct.ZAIKO_YOUHI)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.Hin_ZAIKO_YOUHI).Dan, .Fld(SpreadFieldId.Hin_ZAIKO_YOUHI).Retu, PI_HinStruct.ZAIKO_YOUHI)
 
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XCBO_GENKA_HOU).Dan, .Fld(SpreadFieldId.XCBO_GENKA_HOU).Retu, PI_HinStruct.GENKA_HOU)
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XCBO_SUR_KANRI_KBN).Dan, .Fld(SpreadFieldId.XCBO_SUR_KANRI_KBN).Retu, PI_HinStruct.SUR_KANRI_KBN)
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XCBO_KNG_HSU).Dan, .Fld(SpreadFieldId.XCBO_KNG_HSU).Retu, PI_HinStruct.KNG_HSU_FL)
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XEDT_KOUSYU_CD).Dan, .Fld(SpreadFieldId.XEDT_KOUSYU_CD).Retu, PI_HinStruct.KOUSYU_CD)
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XEDT_KEIJOU_CD).Dan, .Fld(SpreadFieldId.XEDT_KEIJOU_CD).Retu, PI_HinStruct.KEIJOU_CD)
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XCBO_JUR_KEI_FL).Dan, .Fld(SpreadFieldId.XCBO_JUR_KEI_FL).Retu, PI_HinStruct.JUR_KEI_FL)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.Hin_GENKA_HOU).Dan, .Fld(SpreadFieldId.Hin_GENKA_HOU).Retu, PI_HinStruct.GENKA_HOU)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.Hin_SUR_KANRI_KBN).Dan, .Fld(SpreadFieldId.Hin_SUR_KANRI_KBN).Retu, PI_HinStruct.SUR_KANRI_KBN)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.Hin_KNG_HSU_FL).Dan, .Fld(SpreadFieldId.Hin_KNG_HSU_FL).Retu, PI_HinStruct.KNG_HSU_FL)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.Hin_KOUSYU_CD).Dan, .Fld(SpreadFieldId.Hin_KOUSYU_CD).Retu, PI_HinStruct.KOUSYU_CD)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.Hin_KEIJOU_CD).Dan, .Fld(SpreadFieldId.Hin_KEIJOU_CD).Retu, PI_HinStruct.KEIJOU_CD)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.Kei_JUR_KEI_FL).Dan, .Fld(SpreadFieldId.Kei_JUR_KEI_FL).Retu, PI_HinStruct.JUR_KEI_FL)
 
                 '税込決算税込
                 If m_Target.TAX_PROC_FL = genmTaxProcFl.DenUti Then
@@ -195,8 +195,8 @@ Partial Public Class OrderInputForm
                     WW_JurGenTnkUti = PI_HinStruct.JUR_HGEN_TNK_NUKI
                 End If
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XEDT_SUR_HGEN_TNK).Dan, .Fld(SpreadFieldId.XEDT_SUR_HGEN_TNK).Retu, WW_SurGenTnkUti)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XEDT_JUR_HGEN_TNK).Dan, .Fld(SpreadFieldId.XEDT_JUR_HGEN_TNK).Retu, WW_JurGenTnkUti)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.SurGenTnk_Standard).Dan, .Fld(SpreadFieldId.SurGenTnk_Standard).Retu, WW_SurGenTnkUti)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.JurGenTnk_Standard).Dan, .Fld(SpreadFieldId.JurGenTnk_Standard).Retu, WW_JurGenTnkUti)
 
                 '税込決算税込
                 If m_Target.TAX_PROC_FL = genmTaxProcFl.DenUti Then
@@ -210,8 +210,8 @@ Partial Public Class OrderInputForm
                     WW_JurZaikoTnkUti = PI_HinStruct.JUR_ZAIKO_TNK
                 End If
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XEDT_SUR_ZAIKO_TNK).Dan, .Fld(SpreadFieldId.XEDT_SUR_ZAIKO_TNK).Retu, WW_SurZaikoTnkUti)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XEDT_JUR_ZAIKO_TNK).Dan, .Fld(SpreadFieldId.XEDT_JUR_ZAIKO_TNK).Retu, WW_JurZaikoTnkUti)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.SurZaikoTnk).Dan, .Fld(SpreadFieldId.SurZaikoTnk).Retu, WW_SurZaikoTnkUti)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.JurZaikoTnk).Dan, .Fld(SpreadFieldId.JurZaikoTnk).Retu, WW_JurZaikoTnkUti)
 
                 ' Only slip types 410 and 420 get a warehouse, delivery date, base price and sales
                 ' price. For every other type these stay as cleared above.
@@ -221,20 +221,20 @@ Partial Public Class OrderInputForm
                         ' Only items with ZAIKO_YOUHI 1 get the warehouse of m_Tanto. Other items
                         ' keep the blank warehouse set earlier.
                         If PI_HinStruct.ZAIKO_YOUHI = 1 Then
-                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XEDT_SOUKO_CD).Dan, .Fld(SpreadFieldId.XEDT_SOUKO_CD).Retu, m_Tanto.SOUKO_CD)
-                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XNAE_SOUKO).Dan, .Fld(SpreadFieldId.XNAE_SOUKO).Retu, m_Tanto.SOUKO_RM)
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.SOUKO_CD).Dan, .Fld(SpreadFieldId.SOUKO_CD).Retu, m_Tanto.SOUKO_CD)
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.SOUKO_RM).Dan, .Fld(SpreadFieldId.SOUKO_RM).Retu, m_Tanto.SOUKO_RM)
                         End If
                     End If
 
                     If (gkinoJYU_USE_NOUKIMEISAI = True) Then
-                        SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XEDT_NOU_KI).Dan, .Fld(SpreadFieldId.XEDT_NOU_KI).Retu, Trim(txtNoukiYmd.Text))
+                        SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.NOUKI_YMD).Dan, .Fld(SpreadFieldId.NOUKI_YMD).Retu, Trim(txtNoukiYmd.Text))
                     End If
 
                     ' Items with GENKA_HOU shnSNY take their base price from the cost prices, all
                     ' others from the stock prices. A G_TANKA_KBN of "K" picks the JUR price, any
                     ' other value the SUR price.
                     Select Case (PI_HinStruct.GENKA_HOU)
-                        Case FKDef.genmGenkaHou.shnSNY
+                        Case FKDef.genmGenkaHou.StandardCost
                             If PI_HinStruct.G_TANKA_KBN = "K" Then
 
                                 '単価　納品の単価（符号は付かない）
@@ -267,7 +267,7 @@ Partial Public Class OrderInputForm
                     If WW_cutTnkKbn = genmCutTnkKbn.CutOnly Then
                         WW_TanKiBase = 0
                     End If
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XEDT_GEN_TANKA).Dan, .Fld(SpreadFieldId.XEDT_GEN_TANKA).Retu, WW_TanKiBase)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.GENTANKA).Dan, .Fld(SpreadFieldId.GENTANKA).Retu, WW_TanKiBase)
 
                     ' The sales price lookup is given the signed quantity and weight from above,
                     ' so they must be final before this call.
@@ -296,7 +296,7 @@ Partial Public Class OrderInputForm
                         AutoCalc_TankaUti(WW_UriTnk, WW_Kazeiritsu, m_Toksk.KNG_HSU_FL, WW_UriTnk)
                     End If
 
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.XEDT_TAN_KIN).Dan, .Fld(SpreadFieldId.XEDT_TAN_KIN).Retu, WW_UriTnk)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.TANKA).Dan, .Fld(SpreadFieldId.TANKA).Retu, WW_UriTnk)
 
                 End If
 
@@ -319,12 +319,12 @@ Partial Public Class OrderInputForm
                            WW_DenGyouNo = 0 Then
 
                             '伝票区分の更新許可
-                            spd1_Main.Cells(PI_FirstRow + .Fld(SpreadFieldId.XEDT_DENP_KBN).Dan, .Fld(SpreadFieldId.XEDT_DENP_KBN).Retu).Locked = False
+                            spd1_Main.Cells(PI_FirstRow + .Fld(SpreadFieldId.DENKU_RM).Dan, .Fld(SpreadFieldId.DENKU_RM).Retu).Locked = False
                             ' Unlocking alone is not enough: the cell is also switched to its
                             ' editable state.
                             SpdComm.SetCellState_Editable(spd1_Main,
-                                                          PI_FirstRow + .Fld(SpreadFieldId.XEDT_DENP_KBN).Dan,
-                                                          .Fld(SpreadFieldId.XEDT_DENP_KBN).Retu,
+                                                          PI_FirstRow + .Fld(SpreadFieldId.DENKU_RM).Dan,
+                                                          .Fld(SpreadFieldId.DENKU_RM).Retu,
                                                           True)
 
                         End If

@@ -18,34 +18,34 @@ Partial Public Class OrderInputForm
 
                 ' A line spans several sheet rows. Each cell is found at PI_FirstRow plus the
                 ' field's Dan offset, in column Retu.
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(I01.col.ZaikoSu_Present).Dan, .Fld(I01.col.ZaikoSu_Present).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.SUNPOU_1).Dan, .Fld(SpreadFieldId.SUNPOU_1).Retu, 0)
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(I01.col.ZaikoSu_UseLot).Dan, .Fld(I01.col.ZaikoSu_UseLot).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.SUNPOU_2).Dan, .Fld(SpreadFieldId.SUNPOU_2).Retu, 0)
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(I01.col.ZaikoSu).Dan, .Fld(I01.col.ZaikoSu).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.SUNPOU_3).Dan, .Fld(SpreadFieldId.SUNPOU_3).Retu, 0)
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(I01.col.ZaikoSu_SelectLot).Dan, .Fld(I01.col.ZaikoSu_SelectLot).Retu, 0)
-
-
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(I01.col.Suryo).Dan, .Fld(I01.col.Suryo).Retu, 0)
-
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(I01.col.SuryoTani).Dan, .Fld(I01.col.SuryoTani).Retu, 0)
-
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(I01.col.Jyu_CntTani).Dan, .Fld(I01.col.Jyu_CntTani).Retu, 0)
-
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(I01.col.Cnt).Dan, .Fld(I01.col.Cnt).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.SUNPOU_4).Dan, .Fld(SpreadFieldId.SUNPOU_4).Retu, 0)
 
 
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(I01.col.HinMei).Dan, .Fld(I01.col.HinMei).Retu, "")
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.KOUSA_1_P).Dan, .Fld(SpreadFieldId.KOUSA_1_P).Retu, 0)
 
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(I01.col.KataKisyu).Dan, .Fld(I01.col.KataKisyu).Retu, "")
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.KOUSA_2_P).Dan, .Fld(SpreadFieldId.KOUSA_2_P).Retu, 0)
+
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.KOUSA_3_P).Dan, .Fld(SpreadFieldId.KOUSA_3_P).Retu, 0)
+
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.KOUSA_4_P).Dan, .Fld(SpreadFieldId.KOUSA_4_P).Retu, 0)
+
+
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.HIN_NM1).Dan, .Fld(SpreadFieldId.HIN_NM1).Retu, "")
+
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.KIKAKU).Dan, .Fld(SpreadFieldId.KIKAKU).Retu, "")
 
                 ' These cells are only reset when the warehouse setting is enabled.
                 If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
 
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(I01.col.NawateKbn).Dan, .Fld(I01.col.NawateKbn).Retu, "")
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.SOUKO_CD).Dan, .Fld(SpreadFieldId.SOUKO_CD).Retu, "")
 
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(I01.col.NawateNm).Dan, .Fld(I01.col.NawateNm).Retu, "")
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.SOUKO_RM).Dan, .Fld(SpreadFieldId.SOUKO_RM).Retu, "")
 
                 End If
 
@@ -53,115 +53,115 @@ Partial Public Class OrderInputForm
                 ' as entered.
                 If FK01.gkinoJYU_USE_NOUKIMEISAI = True Then
 
-                    SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(I01.col.HacYmd).Dan, .Fld(I01.col.HacYmd).Retu, "")
+                    SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.NOUKI_YMD).Dan, .Fld(SpreadFieldId.NOUKI_YMD).Retu, "")
 
                 End If
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(I01.col.WTNohinya_ZaikoSu_Palette).Dan, .Fld(I01.col.WTNohinya_ZaikoSu_Palette).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.SUR).Dan, .Fld(SpreadFieldId.SUR).Retu, 0)
 
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(I01.col.DtlLotNo).Dan, .Fld(I01.col.DtlLotNo).Retu, "")
-
-
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(I01.col.DtlZaikoSu_Palette).Dan, .Fld(I01.col.DtlZaikoSu_Palette).Retu, 0)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.SUR_TANI_NM).Dan, .Fld(SpreadFieldId.SUR_TANI_NM).Retu, "")
 
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(I01.col.DtlZaikoSu_UseLot).Dan, .Fld(I01.col.DtlZaikoSu_UseLot).Retu, 0)
-
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(I01.col.DtlZaikoSu_SelectLot).Dan, .Fld(I01.col.DtlZaikoSu_SelectLot).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.TANI_JUR).Dan, .Fld(SpreadFieldId.TANI_JUR).Retu, 0)
 
 
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(I01.col.NisugataSyurui).Dan, .Fld(I01.col.NisugataSyurui).Retu, "")
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.JUR).Dan, .Fld(SpreadFieldId.JUR).Retu, 0)
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(I01.col.NisugataSu).Dan, .Fld(I01.col.NisugataSu).Retu, 0)
-
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(I01.col.NisugataSuryo).Dan, .Fld(I01.col.NisugataSuryo).Retu, 0)
-
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(I01.col.SizeInfoHyoji).Dan, .Fld(I01.col.SizeInfoHyoji).Retu, "")
-
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(I01.col.SizeTani).Dan, .Fld(I01.col.SizeTani).Retu, 0)
-
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(I01.col.SizeSu).Dan, .Fld(I01.col.SizeSu).Retu, 0)
-
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(I01.col.MeisaiBikou).Dan, .Fld(I01.col.MeisaiBikou).Retu, "")
-
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(I01.col.DtlZaiko).Dan, .Fld(I01.col.DtlZaiko).Retu, "")
-
-                SpdComm.SetCellValue_Boolean(spd1_Main, PI_FirstRow + .Fld(I01.col.SyohinFlg).Dan, .Fld(I01.col.SyohinFlg).Retu, False)
-
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(I01.col.ZeriKbn).Dan, .Fld(I01.col.ZeriKbn).Retu, "")
-
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(I01.col.ZeriKin).Dan, .Fld(I01.col.ZeriKin).Retu, "")
-
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(I01.col.KgkKetShori).Dan, .Fld(I01.col.KgkKetShori).Retu, 0)
-
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(I01.col.STKbn).Dan, .Fld(I01.col.STKbn).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.KIN).Dan, .Fld(SpreadFieldId.KIN).Retu, 0)
 
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(I01.col.Janry_WK1Lot).Dan, .Fld(I01.col.Janry_WK1Lot).Retu, 0)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.G_TANKA_KBN).Dan, .Fld(SpreadFieldId.G_TANKA_KBN).Retu, "")
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(I01.col.IrisuCnt).Dan, .Fld(I01.col.IrisuCnt).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.GENTANKA).Dan, .Fld(SpreadFieldId.GENTANKA).Retu, 0)
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(I01.col.KariSiireTanka).Dan, .Fld(I01.col.KariSiireTanka).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.GENKA).Dan, .Fld(SpreadFieldId.GENKA).Retu, 0)
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(I01.col.KariBaitanka).Dan, .Fld(I01.col.KariBaitanka).Retu, 0)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.TANKA_KBN).Dan, .Fld(SpreadFieldId.TANKA_KBN).Retu, "")
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(I01.col.MasterChk_HinCd).Dan, .Fld(I01.col.MasterChk_HinCd).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.TANKA).Dan, .Fld(SpreadFieldId.TANKA).Retu, 0)
+
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.ZEIOFF).Dan, .Fld(SpreadFieldId.ZEIOFF).Retu, 0)
+
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.SIRSK_CD).Dan, .Fld(SpreadFieldId.SIRSK_CD).Retu, "")
+
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.SIRSK_RM).Dan, .Fld(SpreadFieldId.SIRSK_RM).Retu, "")
+
+                SpdComm.SetCellValue_Boolean(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.CHOKUSO_FL).Dan, .Fld(SpreadFieldId.CHOKUSO_FL).Retu, False)
+
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.HIN_SYU_CD).Dan, .Fld(SpreadFieldId.HIN_SYU_CD).Retu, "")
+
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.HIN_SYU_RM).Dan, .Fld(SpreadFieldId.HIN_SYU_RM).Retu, "")
+
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.HIN_SYU_BNR).Dan, .Fld(SpreadFieldId.HIN_SYU_BNR).Retu, 0)
+
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.CUT_KBN).Dan, .Fld(SpreadFieldId.CUT_KBN).Retu, 0)
 
 
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(I01.col.HinCd).Dan, .Fld(I01.col.HinCd).Retu, "")
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.Kou_HIJYU).Dan, .Fld(SpreadFieldId.Kou_HIJYU).Retu, 0)
 
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(I01.col.ParLevel).Dan, .Fld(I01.col.ParLevel).Retu, "")
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.Hyo_METUKE).Dan, .Fld(SpreadFieldId.Hyo_METUKE).Retu, 0)
+
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.INSU).Dan, .Fld(SpreadFieldId.INSU).Retu, 0)
+
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.JYU_NAGASA).Dan, .Fld(SpreadFieldId.JYU_NAGASA).Retu, 0)
+
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.ZEI).Dan, .Fld(SpreadFieldId.ZEI).Retu, 0)
+
+
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.KAZEI_CD).Dan, .Fld(SpreadFieldId.KAZEI_CD).Retu, "")
+
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.KAZEI_RM).Dan, .Fld(SpreadFieldId.KAZEI_RM).Retu, "")
 
                 ' The tax rate is reset to 0 along with the product. It is looked up again only
                 ' through SpdInput_On_MeiNoukiYmd.
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(I01.col.ZeiRitu).Dan, .Fld(I01.col.ZeiRitu).Retu, 0)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.ZEIRIT).Dan, .Fld(SpreadFieldId.ZEIRIT).Retu, 0)
 
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(I01.col.HTanka_GenryoKin).Dan, .Fld(I01.col.HTanka_GenryoKin).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.ZEIOFF).Dan, .Fld(SpreadFieldId.ZEIOFF).Retu, 0)
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(I01.col.HTanka_RoumuhiSyouyo).Dan, .Fld(I01.col.HTanka_RoumuhiSyouyo).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.ZEI).Dan, .Fld(SpreadFieldId.ZEI).Retu, 0)
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(I01.col.HTanka_RoumuhiKan).Dan, .Fld(I01.col.HTanka_RoumuhiKan).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.GEN_ZEIOFF).Dan, .Fld(SpreadFieldId.GEN_ZEIOFF).Retu, 0)
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(I01.col.HTanka_SyouyouhiTotal).Dan, .Fld(I01.col.HTanka_SyouyouhiTotal).Retu, 0)
-
-
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(I01.col.MBtaniHinMasterTourokuKBN).Dan, .Fld(I01.col.MBtaniHinMasterTourokuKBN).Retu, "")
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.GEN_ZEI).Dan, .Fld(SpreadFieldId.GEN_ZEI).Retu, 0)
 
 
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(I01.col.SuGyouRetuNo_Shimekiri).Dan, .Fld(I01.col.SuGyouRetuNo_Shimekiri).Retu, 0)
-
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(I01.col.SuGyouRetuNo_Tougetu).Dan, .Fld(I01.col.SuGyouRetuNo_Tougetu).Retu, 0)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.Hin_JIGYOU_CD).Dan, .Fld(SpreadFieldId.Hin_JIGYOU_CD).Retu, "")
 
 
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(I01.col.NouhinyaRetuNo_GENKAKIN1).Dan, .Fld(I01.col.NouhinyaRetuNo_GENKAKIN1).Retu, 0)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.Hin_JUR_HSU_FL).Dan, .Fld(SpreadFieldId.Hin_JUR_HSU_FL).Retu, 0)
 
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(I01.col.NouhinyaRetuNo_GENKAKIN2).Dan, .Fld(I01.col.NouhinyaRetuNo_GENKAKIN2).Retu, 0)
-
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(I01.col.NouhinyaRetuNo_GENKAKIN3).Dan, .Fld(I01.col.NouhinyaRetuNo_GENKAKIN3).Retu, 0)
-
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(I01.col.NouhinyaRetuNo_GENKAKIN4).Dan, .Fld(I01.col.NouhinyaRetuNo_GENKAKIN4).Retu, 0)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.Hin_LOT_FL).Dan, .Fld(SpreadFieldId.Hin_LOT_FL).Retu, 0)
 
 
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(I01.col.PackToniCnt).Dan, .Fld(I01.col.PackToniCnt).Retu, "")
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.Hin_ZAIKO_YOUHI).Dan, .Fld(SpreadFieldId.Hin_ZAIKO_YOUHI).Retu, 0)
 
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(I01.col.PackSospuKbn).Dan, .Fld(I01.col.PackSospuKbn).Retu, "")
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.Hin_GENKA_HOU).Dan, .Fld(SpreadFieldId.Hin_GENKA_HOU).Retu, 0)
 
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(I01.col.SlideCnt).Dan, .Fld(I01.col.SlideCnt).Retu, 0)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.Hin_SUR_KANRI_KBN).Dan, .Fld(SpreadFieldId.Hin_SUR_KANRI_KBN).Retu, 0)
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(I01.col.IniZaikoSu_PAL_GK_CalcRetuNo).Dan, .Fld(I01.col.IniZaikoSu_PAL_GK_CalcRetuNo).Retu, 0)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.Hin_KNG_HSU_FL).Dan, .Fld(SpreadFieldId.Hin_KNG_HSU_FL).Retu, 0)
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(I01.col.IniZaikoSu_PAL_LT_CalcRetuNo).Dan, .Fld(I01.col.IniZaikoSu_PAL_LT_CalcRetuNo).Retu, 0)
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(I01.col.IniZaikoSu_CS_GK_CalcRetuNo).Dan, .Fld(I01.col.IniZaikoSu_CS_GK_CalcRetuNo).Retu, 0)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.Hin_KOUSYU_CD).Dan, .Fld(SpreadFieldId.Hin_KOUSYU_CD).Retu, "")
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(I01.col.IniZaikoSu_CS_LT_CalcRetuNo).Dan, .Fld(I01.col.IniZaikoSu_CS_LT_CalcRetuNo).Retu, 0)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.Hin_KEIJOU_CD).Dan, .Fld(SpreadFieldId.Hin_KEIJOU_CD).Retu, "")
+
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.Kei_JUR_KEI_FL).Dan, .Fld(SpreadFieldId.Kei_JUR_KEI_FL).Retu, 0)
+
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.SurGenTnk_Standard).Dan, .Fld(SpreadFieldId.SurGenTnk_Standard).Retu, 0)
+
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.JurGenTnk_Standard).Dan, .Fld(SpreadFieldId.JurGenTnk_Standard).Retu, 0)
+
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.SurZaikoTnk).Dan, .Fld(SpreadFieldId.SurZaikoTnk).Retu, 0)
+
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.JurZaikoTnk).Dan, .Fld(SpreadFieldId.JurZaikoTnk).Retu, 0)
 
 
                 Dim RowNo As Integer = 0
 
 
-                RowNo = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(I01.col.NyukoDtlRowNo).Dan, .Fld(I01.col.NyukoDtlRowNo).Retu)
+                RowNo = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.YukoZaikoListIndex).Dan, .Fld(SpreadFieldId.YukoZaikoListIndex).Retu)
 
                 ' Initialize must run before the assignment below, so the line's slot receives the
                 ' emptied allocation state, not whatever the shared member last held.
@@ -225,9 +225,9 @@ Partial Public Class OrderInputForm
             With m_SpdInfo
 
                 '出荷日
-                strNouhinYmd = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(I01.col.HacYmd).Dan, .Fld(I01.col.HacYmd).Retu)
+                strNouhinYmd = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.NOUKI_YMD).Dan, .Fld(SpreadFieldId.NOUKI_YMD).Retu)
                 '品番
-                strHinCd = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(I01.col.HinCd).Dan, .Fld(I01.col.HinCd).Retu)
+                strHinCd = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.KAZEI_CD).Dan, .Fld(SpreadFieldId.KAZEI_CD).Retu)
 
                 'strNouhinYmd ＝　出荷ＹＭＤが入っていなかったら課税計算日　入っていたらその日付
                 If strNouhinYmd <> "" Then
@@ -240,7 +240,7 @@ Partial Public Class OrderInputForm
 
                 ' blnChangeMei is passed in as False and only read back from this call. Cost,
                 ' amount and totals are recalculated only when it comes back True.
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(I01.col.ZeiRitu).Dan, .Fld(I01.col.ZeiRitu).Retu, intZeiritu, blnChangeMei)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.ZEIRIT).Dan, .Fld(SpreadFieldId.ZEIRIT).Retu, intZeiritu, blnChangeMei)
 
                 If blnChangeMei = True Then
 

@@ -45,37 +45,37 @@ Partial Public Class OrderInputForm
         Dim CHUSI_EDA_NO As String = ""
 
         Try
-            CUT_TNK_KBN = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.CUT_TNK_KBN).Dan,
-                                                       m_SpdInfo.Fld(SpreadFieldId.CUT_TNK_KBN).Retu)
-            DENKU_KBN = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.DENKU_KBN).Dan,
-                                                    m_SpdInfo.Fld(SpreadFieldId.DENKU_KBN).Retu)
-            TOKHIN_CD = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.TOKHIN_CD).Dan,
-                                                    m_SpdInfo.Fld(SpreadFieldId.TOKHIN_CD).Retu)
-            SURYO = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.SURYO).Dan,
-                                                 m_SpdInfo.Fld(SpreadFieldId.SURYO).Retu)
-            SURYO_HASU_SYOSAI = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.SURYO_HASU_SYOSAI).Dan,
-                                                             m_SpdInfo.Fld(SpreadFieldId.SURYO_HASU_SYOSAI).Retu)
-            GENKA_TANKA_KBN = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.GENKA_TANKA_KBN).Dan,
-                                                          m_SpdInfo.Fld(SpreadFieldId.GENKA_TANKA_KBN).Retu)
-            GENKA_TNK = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.GENKA_TNK).Dan,
-                                                     m_SpdInfo.Fld(SpreadFieldId.GENKA_TNK).Retu)
+            CUT_TNK_KBN = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.CUT_KBN).Dan,
+                                                       m_SpdInfo.Fld(SpreadFieldId.CUT_KBN).Retu)
+            DENKU_KBN = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.DENKU_CD).Dan,
+                                                    m_SpdInfo.Fld(SpreadFieldId.DENKU_CD).Retu)
+            TOKHIN_CD = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.HIN_CD).Dan,
+                                                    m_SpdInfo.Fld(SpreadFieldId.HIN_CD).Retu)
+            SURYO = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.SUR).Dan,
+                                                 m_SpdInfo.Fld(SpreadFieldId.SUR).Retu)
+            SURYO_HASU_SYOSAI = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.JUR).Dan,
+                                                             m_SpdInfo.Fld(SpreadFieldId.JUR).Retu)
+            GENKA_TANKA_KBN = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.G_TANKA_KBN).Dan,
+                                                          m_SpdInfo.Fld(SpreadFieldId.G_TANKA_KBN).Retu)
+            GENKA_TNK = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.GENTANKA).Dan,
+                                                     m_SpdInfo.Fld(SpreadFieldId.GENTANKA).Retu)
             TANKA_KBN = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.TANKA_KBN).Dan,
                                                     m_SpdInfo.Fld(SpreadFieldId.TANKA_KBN).Retu)
             TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.TANKA).Dan,
                                                  m_SpdInfo.Fld(SpreadFieldId.TANKA).Retu)
-            ZEI_RITU = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.ZEI_RITU).Dan,
-                                                    m_SpdInfo.Fld(SpreadFieldId.ZEI_RITU).Retu)
+            ZEI_RITU = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.ZEIRIT).Dan,
+                                                    m_SpdInfo.Fld(SpreadFieldId.ZEIRIT).Retu)
 
-            L_B_KAKER_L = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.L_B_KAKER_L).Dan,
-                                                       m_SpdInfo.Fld(SpreadFieldId.L_B_KAKER_L).Retu)
-            L_B_KAKER_M = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.L_B_KAKER_M).Dan,
-                                                       m_SpdInfo.Fld(SpreadFieldId.L_B_KAKER_M).Retu)
-            L_B_KAKER_S = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.L_B_KAKER_S).Dan,
-                                                       m_SpdInfo.Fld(SpreadFieldId.L_B_KAKER_S).Retu)
-            CHUSI_NO = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.CHUSI_NO).Dan,
-                                                   m_SpdInfo.Fld(SpreadFieldId.CHUSI_NO).Retu)
-            CHUSI_EDA_NO = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.CHUSI_EDA_NO).Dan,
-                                                       m_SpdInfo.Fld(SpreadFieldId.CHUSI_EDA_NO).Retu)
+            L_B_KAKER_L = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.SUNPOU_1).Dan,
+                                                       m_SpdInfo.Fld(SpreadFieldId.SUNPOU_1).Retu)
+            L_B_KAKER_M = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.SUNPOU_2).Dan,
+                                                       m_SpdInfo.Fld(SpreadFieldId.SUNPOU_2).Retu)
+            L_B_KAKER_S = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.SUNPOU_4).Dan,
+                                                       m_SpdInfo.Fld(SpreadFieldId.SUNPOU_4).Retu)
+            CHUSI_NO = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.Hin_KOUSYU_CD).Dan,
+                                                   m_SpdInfo.Fld(SpreadFieldId.Hin_KOUSYU_CD).Retu)
+            CHUSI_EDA_NO = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.Hin_KEIJOU_CD).Dan,
+                                                       m_SpdInfo.Fld(SpreadFieldId.Hin_KEIJOU_CD).Retu)
 
             ' The customer-part price lookup runs only when the system flag is 2 or more.
             ' Otherwise the grid price is used as it stands.
@@ -140,12 +140,9 @@ Partial Public Class OrderInputForm
                 TANKA_SURYO = SURYO
             End If
 
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.TANKA_SURYO).Dan,
-                                         m_SpdInfo.Fld(SpreadFieldId.TANKA_SURYO).Retu,
-                                         TANKA_SURYO)
 
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.GENKA_KIN).Dan,
-                                         m_SpdInfo.Fld(SpreadFieldId.GENKA_KIN).Retu,
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.GENKA).Dan,
+                                         m_SpdInfo.Fld(SpreadFieldId.GENKA).Retu,
                                          GENKA_KIN)
 
             ' SpdInput_On_Genka reads GENKA_KIN back from the grid, so that cell must be written
@@ -153,8 +150,8 @@ Partial Public Class OrderInputForm
             ' refreshed twice; the single refresh comes last.
             SpdInput_On_Genka(PI_FirstRow, False)
 
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.KINGAKU).Dan,
-                                         m_SpdInfo.Fld(SpreadFieldId.KINGAKU).Retu,
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.KIN).Dan,
+                                         m_SpdInfo.Fld(SpreadFieldId.KIN).Retu,
                                          KINGAKU)
 
             SpdInput_On_Kin(PI_FirstRow, False)
@@ -214,31 +211,31 @@ Partial Public Class OrderInputForm
             Dim GENKA_TNK_ETC As Decimal
             Dim GENKA_TNK_ETC_K As Decimal
 
-            DENKU_KBN = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.DENKU_KBN).Dan,
-                                                    m_SpdInfo.Fld(SpreadFieldId.DENKU_KBN).Retu)
+            DENKU_KBN = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.DENKU_CD).Dan,
+                                                    m_SpdInfo.Fld(SpreadFieldId.DENKU_CD).Retu)
             ' m_DenkuJyu is later indexed with this value without a check. It must be a valid
             ' index for every slip type that passes the 410/420 test.
             DenkuIdx = FK07.FK07_GetDenkuIdx(m_DenkuJyu, DENKU_KBN)
 
-            SURYO = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.SURYO).Dan,
-                                                 m_SpdInfo.Fld(SpreadFieldId.SURYO).Retu)
-            SURYO_HASU_SYOSAI = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.SURYO_HASU_SYOSAI).Dan,
-                                                             m_SpdInfo.Fld(SpreadFieldId.SURYO_HASU_SYOSAI).Retu)
+            SURYO = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.SUR).Dan,
+                                                 m_SpdInfo.Fld(SpreadFieldId.SUR).Retu)
+            SURYO_HASU_SYOSAI = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.JUR).Dan,
+                                                             m_SpdInfo.Fld(SpreadFieldId.JUR).Retu)
 
-            GENKA_TANKA_KBN = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.GENKA_TANKA_KBN).Dan,
-                                                          m_SpdInfo.Fld(SpreadFieldId.GENKA_TANKA_KBN).Retu)
-            GENKA_TNK = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.GENKA_TNK).Dan,
-                                                     m_SpdInfo.Fld(SpreadFieldId.GENKA_TNK).Retu)
-            GENKA_HOU = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.GENKA_HOU).Dan,
-                                                     m_SpdInfo.Fld(SpreadFieldId.GENKA_HOU).Retu)
-            GENKA_TNK_STD = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.GENKA_TNK_STD).Dan,
-                                                         m_SpdInfo.Fld(SpreadFieldId.GENKA_TNK_STD).Retu)
-            GENKA_TNK_STD_K = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.GENKA_TNK_STD_K).Dan,
-                                                           m_SpdInfo.Fld(SpreadFieldId.GENKA_TNK_STD_K).Retu)
-            GENKA_TNK_ETC = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.GENKA_TNK_ETC).Dan,
-                                                         m_SpdInfo.Fld(SpreadFieldId.GENKA_TNK_ETC).Retu)
-            GENKA_TNK_ETC_K = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.GENKA_TNK_ETC_K).Dan,
-                                                           m_SpdInfo.Fld(SpreadFieldId.GENKA_TNK_ETC_K).Retu)
+            GENKA_TANKA_KBN = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.G_TANKA_KBN).Dan,
+                                                          m_SpdInfo.Fld(SpreadFieldId.G_TANKA_KBN).Retu)
+            GENKA_TNK = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.GENTANKA).Dan,
+                                                     m_SpdInfo.Fld(SpreadFieldId.GENTANKA).Retu)
+            GENKA_HOU = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.Hin_GENKA_HOU).Dan,
+                                                     m_SpdInfo.Fld(SpreadFieldId.Hin_GENKA_HOU).Retu)
+            GENKA_TNK_STD = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.SurGenTnk_Standard).Dan,
+                                                         m_SpdInfo.Fld(SpreadFieldId.SurGenTnk_Standard).Retu)
+            GENKA_TNK_STD_K = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.JurGenTnk_Standard).Dan,
+                                                           m_SpdInfo.Fld(SpreadFieldId.JurGenTnk_Standard).Retu)
+            GENKA_TNK_ETC = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.SurZaikoTnk).Dan,
+                                                         m_SpdInfo.Fld(SpreadFieldId.SurZaikoTnk).Retu)
+            GENKA_TNK_ETC_K = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.JurZaikoTnk).Dan,
+                                                           m_SpdInfo.Fld(SpreadFieldId.JurZaikoTnk).Retu)
 
             ' Other slip types exit before any cell is written, so their cost cells stay as they
             ' were. The Finally block still runs, but msg is empty, so no message box is shown.
@@ -271,14 +268,14 @@ Partial Public Class OrderInputForm
             AutoCalc_Genka(GENKA_TANKA_KBN, SURYO, SURYO_HASU_SYOSAI, GENKA_TNK,
                            m_Toksk.KNG_HSU_FL, GENKA_KIN)
 
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.GENKA_TNK).Dan,
-                                         m_SpdInfo.Fld(SpreadFieldId.GENKA_TNK).Retu,
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.GENTANKA).Dan,
+                                         m_SpdInfo.Fld(SpreadFieldId.GENTANKA).Retu,
                                          GENKA_TNK)
 
             ' RecalcFlg starts False, so SpdInput_On_Genka runs only if this call leaves it True.
             ' Otherwise neither the dependent cells nor the totals are refreshed.
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.GENKA_KIN).Dan,
-                                         m_SpdInfo.Fld(SpreadFieldId.GENKA_KIN).Retu,
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.GENKA).Dan,
+                                         m_SpdInfo.Fld(SpreadFieldId.GENKA).Retu,
                                          GENKA_KIN,
                                          RecalcFlg)
             If RecalcFlg Then
@@ -321,22 +318,22 @@ Partial Public Class OrderInputForm
 
         Try
 
-            SURYO = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.SURYO).Dan,
-                                                 m_SpdInfo.Fld(SpreadFieldId.SURYO).Retu)
-            SURYO_HASU_SYOSAI = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.SURYO_HASU_SYOSAI).Dan,
-                                                             m_SpdInfo.Fld(SpreadFieldId.SURYO_HASU_SYOSAI).Retu)
-            GENKA_TANKA_KBN = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.GENKA_TANKA_KBN).Dan,
-                                                          m_SpdInfo.Fld(SpreadFieldId.GENKA_TANKA_KBN).Retu)
-            GENKA_TNK = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.GENKA_TNK).Dan,
-                                                     m_SpdInfo.Fld(SpreadFieldId.GENKA_TNK).Retu)
+            SURYO = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.SUR).Dan,
+                                                 m_SpdInfo.Fld(SpreadFieldId.SUR).Retu)
+            SURYO_HASU_SYOSAI = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.JUR).Dan,
+                                                             m_SpdInfo.Fld(SpreadFieldId.JUR).Retu)
+            GENKA_TANKA_KBN = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.G_TANKA_KBN).Dan,
+                                                          m_SpdInfo.Fld(SpreadFieldId.G_TANKA_KBN).Retu)
+            GENKA_TNK = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.GENTANKA).Dan,
+                                                     m_SpdInfo.Fld(SpreadFieldId.GENTANKA).Retu)
 
             AutoCalc_Genka(GENKA_TANKA_KBN, SURYO, SURYO_HASU_SYOSAI, GENKA_TNK,
                            m_Toksk.KNG_HSU_FL, GENKA_KIN)
 
             ' Same rule as in SpdInput_On_GTankaKbn: the follow-up and the totals refresh depend
             ' on the flag this call leaves.
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.GENKA_KIN).Dan,
-                                         m_SpdInfo.Fld(SpreadFieldId.GENKA_KIN).Retu,
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.GENKA).Dan,
+                                         m_SpdInfo.Fld(SpreadFieldId.GENKA).Retu,
                                          GENKA_KIN,
                                          RecalcFlg)
             If RecalcFlg Then
@@ -375,10 +372,10 @@ Partial Public Class OrderInputForm
             Dim CHUSI_TNK As Decimal
             Dim CHUSI_TNK_SUB As Decimal
 
-            GENKA_KIN = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.GENKA_KIN).Dan,
-                                                     m_SpdInfo.Fld(SpreadFieldId.GENKA_KIN).Retu)
-            ZEI_RITU = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.ZEI_RITU).Dan,
-                                                    m_SpdInfo.Fld(SpreadFieldId.ZEI_RITU).Retu)
+            GENKA_KIN = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.GENKA).Dan,
+                                                     m_SpdInfo.Fld(SpreadFieldId.GENKA).Retu)
+            ZEI_RITU = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.ZEIRIT).Dan,
+                                                    m_SpdInfo.Fld(SpreadFieldId.ZEIRIT).Retu)
 
             ' CHUSI_TNK mirrors the cost amount and CHUSI_TNK_SUB is reset to 0 on every call.
             ' Values typed into those cells are overwritten whenever the cost amount is
@@ -386,12 +383,12 @@ Partial Public Class OrderInputForm
             CHUSI_TNK = GENKA_KIN
             CHUSI_TNK_SUB = 0
 
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.CHUSI_TNK).Dan,
-                                         m_SpdInfo.Fld(SpreadFieldId.CHUSI_TNK).Retu,
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.GEN_ZEIOFF).Dan,
+                                         m_SpdInfo.Fld(SpreadFieldId.GEN_ZEIOFF).Retu,
                                          CHUSI_TNK)
 
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.CHUSI_TNK_SUB).Dan,
-                                         m_SpdInfo.Fld(SpreadFieldId.CHUSI_TNK_SUB).Retu,
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.GEN_ZEI).Dan,
+                                         m_SpdInfo.Fld(SpreadFieldId.GEN_ZEI).Retu,
                                          CHUSI_TNK_SUB)
 
             If PI_RefreshTotal Then
@@ -456,52 +453,52 @@ Partial Public Class OrderInputForm
             Dim GENKA_TNK_ETC As Decimal
             Dim GENKA_TNK As Decimal
 
-            CUT_TNK_KBN = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.CUT_TNK_KBN).Dan,
-                                                       m_SpdInfo.Fld(SpreadFieldId.CUT_TNK_KBN).Retu)
+            CUT_TNK_KBN = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.CUT_KBN).Dan,
+                                                       m_SpdInfo.Fld(SpreadFieldId.CUT_KBN).Retu)
 
-            DENKU_KBN = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.DENKU_KBN).Dan,
-                                                    m_SpdInfo.Fld(SpreadFieldId.DENKU_KBN).Retu)
+            DENKU_KBN = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.DENKU_CD).Dan,
+                                                    m_SpdInfo.Fld(SpreadFieldId.DENKU_CD).Retu)
             DenkuIdx = FK07.FK07_GetDenkuIdx(m_DenkuJyu, DENKU_KBN)
 
-            TOKHIN_CD = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.TOKHIN_CD).Dan,
-                                                    m_SpdInfo.Fld(SpreadFieldId.TOKHIN_CD).Retu)
+            TOKHIN_CD = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.HIN_CD).Dan,
+                                                    m_SpdInfo.Fld(SpreadFieldId.HIN_CD).Retu)
 
-            SURYO = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.SURYO).Dan,
-                                                 m_SpdInfo.Fld(SpreadFieldId.SURYO).Retu)
-            SURYO_HASU_SYOSAI = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.SURYO_HASU_SYOSAI).Dan,
-                                                             m_SpdInfo.Fld(SpreadFieldId.SURYO_HASU_SYOSAI).Retu)
+            SURYO = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.SUR).Dan,
+                                                 m_SpdInfo.Fld(SpreadFieldId.SUR).Retu)
+            SURYO_HASU_SYOSAI = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.JUR).Dan,
+                                                             m_SpdInfo.Fld(SpreadFieldId.JUR).Retu)
             TANKA_KBN = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.TANKA_KBN).Dan,
                                                     m_SpdInfo.Fld(SpreadFieldId.TANKA_KBN).Retu)
             TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.TANKA).Dan,
                                                  m_SpdInfo.Fld(SpreadFieldId.TANKA).Retu)
 
-            ZEI_RITU = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.ZEI_RITU).Dan,
-                                                    m_SpdInfo.Fld(SpreadFieldId.ZEI_RITU).Retu)
+            ZEI_RITU = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.ZEIRIT).Dan,
+                                                    m_SpdInfo.Fld(SpreadFieldId.ZEIRIT).Retu)
 
-            L_B_KAKER_L = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.L_B_KAKER_L).Dan,
-                                                       m_SpdInfo.Fld(SpreadFieldId.L_B_KAKER_L).Retu)
-            L_B_KAKER_M = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.L_B_KAKER_M).Dan,
-                                                       m_SpdInfo.Fld(SpreadFieldId.L_B_KAKER_M).Retu)
-            L_B_KAKER_S = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.L_B_KAKER_S).Dan,
-                                                       m_SpdInfo.Fld(SpreadFieldId.L_B_KAKER_S).Retu)
+            L_B_KAKER_L = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.SUNPOU_1).Dan,
+                                                       m_SpdInfo.Fld(SpreadFieldId.SUNPOU_1).Retu)
+            L_B_KAKER_M = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.SUNPOU_2).Dan,
+                                                       m_SpdInfo.Fld(SpreadFieldId.SUNPOU_2).Retu)
+            L_B_KAKER_S = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.SUNPOU_4).Dan,
+                                                       m_SpdInfo.Fld(SpreadFieldId.SUNPOU_4).Retu)
 
-            CHUSI_NO = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.CHUSI_NO).Dan, m_SpdInfo.Fld(SpreadFieldId.CHUSI_NO).Retu)
-            CHUSI_EDA_NO = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.CHUSI_EDA_NO).Dan, m_SpdInfo.Fld(SpreadFieldId.CHUSI_EDA_NO).Retu)
+            CHUSI_NO = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.Hin_KOUSYU_CD).Dan, m_SpdInfo.Fld(SpreadFieldId.Hin_KOUSYU_CD).Retu)
+            CHUSI_EDA_NO = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.Hin_KEIJOU_CD).Dan, m_SpdInfo.Fld(SpreadFieldId.Hin_KEIJOU_CD).Retu)
 
-            GENKA_HOU = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.GENKA_HOU).Dan,
-                                                     m_SpdInfo.Fld(SpreadFieldId.GENKA_HOU).Retu)
+            GENKA_HOU = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.Hin_GENKA_HOU).Dan,
+                                                     m_SpdInfo.Fld(SpreadFieldId.Hin_GENKA_HOU).Retu)
 
-            GENKA_TANKA_KBN = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.GENKA_TANKA_KBN).Dan,
-                                                          m_SpdInfo.Fld(SpreadFieldId.GENKA_TANKA_KBN).Retu)
+            GENKA_TANKA_KBN = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.G_TANKA_KBN).Dan,
+                                                          m_SpdInfo.Fld(SpreadFieldId.G_TANKA_KBN).Retu)
 
-            GENKA_TNK_STD = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.GENKA_TNK_STD).Dan,
-                                                         m_SpdInfo.Fld(SpreadFieldId.GENKA_TNK_STD).Retu)
-            GENKA_TNK_STD_K = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.GENKA_TNK_STD_K).Dan,
-                                                           m_SpdInfo.Fld(SpreadFieldId.GENKA_TNK_STD_K).Retu)
-            GENKA_TNK_ETC = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.GENKA_TNK_ETC).Dan,
-                                                         m_SpdInfo.Fld(SpreadFieldId.GENKA_TNK_ETC).Retu)
-            GENKA_TNK_ETC_K = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.GENKA_TNK_ETC_K).Dan,
-                                                           m_SpdInfo.Fld(SpreadFieldId.GENKA_TNK_ETC_K).Retu)
+            GENKA_TNK_STD = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.SurGenTnk_Standard).Dan,
+                                                         m_SpdInfo.Fld(SpreadFieldId.SurGenTnk_Standard).Retu)
+            GENKA_TNK_STD_K = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.JurGenTnk_Standard).Dan,
+                                                           m_SpdInfo.Fld(SpreadFieldId.JurGenTnk_Standard).Retu)
+            GENKA_TNK_ETC = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.SurZaikoTnk).Dan,
+                                                         m_SpdInfo.Fld(SpreadFieldId.SurZaikoTnk).Retu)
+            GENKA_TNK_ETC_K = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.JurZaikoTnk).Dan,
+                                                           m_SpdInfo.Fld(SpreadFieldId.JurZaikoTnk).Retu)
             ' With PI_GetTanka False the grid price is kept and only the amount is recomputed.
             ' Here the return code is not tested and no source table is passed, so TANKA is used
             ' as the call leaves it.
@@ -512,7 +509,7 @@ Partial Public Class OrderInputForm
                           L_B_KAKER_L, L_B_KAKER_M, L_B_KAKER_S,
                           TANKA_KBN, CHUSI_NO, CHUSI_EDA_NO,
                           txtDenYmd.Text.Trim, SURYO, SURYO_HASU_SYOSAI,
-                          CUT_TNK_KBN, TANKA, , FKDef.genmKakerituYouhi.Need)
+                          CUT_TNK_KBN, TANKA, FK08.FK08GetUriTnk_SorceTable.None, FKDef.genmKakerituYouhi.Need)
 
                 ' The looked-up price is given the slip-type sign the same way as cost price: take
                 ' the absolute value, then multiply by TANKA_FUGO. The tax-inclusive step below
@@ -538,17 +535,14 @@ Partial Public Class OrderInputForm
                 TANKA_SURYO = SURYO
             End If
 
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.TANKA_SURYO).Dan,
-                                         m_SpdInfo.Fld(SpreadFieldId.TANKA_SURYO).Retu,
-                                         TANKA_SURYO)
 
             SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.TANKA).Dan,
                                          m_SpdInfo.Fld(SpreadFieldId.TANKA).Retu,
                                          TANKA)
 
             ' RecalcFlg starts False, so SpdInput_On_Kin runs only if this call leaves it True.
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.KINGAKU).Dan,
-                                         m_SpdInfo.Fld(SpreadFieldId.KINGAKU).Retu,
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.KIN).Dan,
+                                         m_SpdInfo.Fld(SpreadFieldId.KIN).Retu,
                                          KINGAKU,
                                          RecalcFlg)
             If RecalcFlg Then
@@ -560,8 +554,8 @@ Partial Public Class OrderInputForm
             ' call.
             If CUT_TNK_KBN = FKDef.genmCutTnkKbn.CutOnly Then
                 '原価方法に依らず0が入る
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.GENKA_TNK).Dan,
-                                             m_SpdInfo.Fld(SpreadFieldId.GENKA_TNK).Retu,
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.GENTANKA).Dan,
+                                             m_SpdInfo.Fld(SpreadFieldId.GENTANKA).Retu,
                                              0,
                                              RecalcFlg)
                 ' True is passed here, so totals are refreshed on this path whatever
@@ -589,8 +583,8 @@ Partial Public Class OrderInputForm
 
                 ' SpdInput_On_GenTanka reads GENKA_TNK from the grid, so this write must come
                 ' before that call.
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.GENKA_TNK).Dan,
-                                             m_SpdInfo.Fld(SpreadFieldId.GENKA_TNK).Retu,
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(SpreadFieldId.GENTANKA).Dan,
+                                             m_SpdInfo.Fld(SpreadFieldId.GENTANKA).Retu,
                                              GENKA_TNK)
 
                 ' As with the CutOnly branch, totals are refreshed here regardless of

@@ -668,7 +668,7 @@ Partial Public Class OrderInputForm
                         ElseIf rtn <> 0 Then
                             Exit Function
                         Else
-                            If gunyJYU_YOSHIN_CHECK = FKDef.genmJyuYousinCheck.urikk Then
+                            If gunyJYU_YOSHIN_CHECK = FKDef.genmKyokaKbn.Nasi Then
                                 ' The test is strictly greater. With a limit of 1,000,000, a
                                 ' balance of exactly 1,000,000 passes and 1,000,001 triggers. The
                                 ' #,##0 format shows 1234567 as 1,234,567.

@@ -71,6 +71,7 @@ Partial Public Class OrderInputForm
         Ok = 0
         Warikomi = 1
         Err = 2
+        Warning = 3
     End Enum
 
     Private Enum bgKousinType

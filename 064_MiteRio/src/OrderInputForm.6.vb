@@ -67,29 +67,29 @@ Partial Public Class OrderInputForm
                     .CanEditAsNewRow = False
 
                     Select Case LM_Index
-                        Case SpreadFieldId.Chk
+                        Case SpreadFieldId.DelChk
                             .Retu = 0 : .Dan = 0 : .RowSpan = 3
                             .IsSkip = True
                             .CellStyleNm = C_STYLENAME_CHK : .ValueAsNewRow = False
-                        Case SpreadFieldId.RecNo
+                        Case SpreadFieldId.CUT_KBN
                             .Retu = 1 : .Dan = 0 : .RowSpan = 3
                             .CellStyleNm = C_STYLENAME_INTEGER_MID : .ValueAsNewRow = 0
                             .CanEditAsNewRow = True
-                        Case SpreadFieldId.UriDen
+                        Case SpreadFieldId.DENKU_RM
                             .Retu = 2 : .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
                             .CanEditAsNewRow = True
-                        Case SpreadFieldId.Mi
+                        Case SpreadFieldId.SYUKKA_RM
                             .Retu = 2 : .Dan = 1 : .IsSkip = True
                             .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = "未納"
-                        Case SpreadFieldId.Stan
+                        Case SpreadFieldId.HIN_CD
                             .Retu = 3 : .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
                             .CanEditAsNewRow = True
-                        Case SpreadFieldId.StanGoukei
+                        Case SpreadFieldId.KIKAKU
                             .Retu = 3 : .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                        Case SpreadFieldId.Code
+                        Case SpreadFieldId.HIN_NM1
                             .Retu = 4 : .Dan = 0
                             ' The Code cell spans columns 4 to 7 when gunyUSE_SUNPOU_3 is 0, and
                             ' columns 4 to 9 otherwise. In the 0 case DispSetting_By_Unyou also
@@ -101,109 +101,109 @@ Partial Public Class OrderInputForm
                                 .ColSpan = 6
                             End If
                             .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                        Case SpreadFieldId.MoushiireSuu
+                        Case SpreadFieldId.SUNPOU_1
                             .Retu = 4 : .Dan = 1 : .ColSpan = 2
                             .CellStyleNm = C_STYLENAME_SUNPOU : .ValueAsNewRow = Decimal.Zero
-                        Case SpreadFieldId.MoushiIreSuuSun
+                        Case SpreadFieldId.KOUSA_1_P
                             .Retu = 4 : .Dan = 2
                             .CellStyleNm = C_STYLENAME_KOUSA : .ValueAsNewRow = 0
-                        Case SpreadFieldId.hiteiSuu
+                        Case SpreadFieldId.KOUSA_1_N
                             .Retu = 5 : .Dan = 2
                             .CellStyleNm = C_STYLENAME_KOUSA : .ValueAsNewRow = 0
-                        Case SpreadFieldId.JyutyuSuu
+                        Case SpreadFieldId.SUNPOU_2
                             .Retu = 6 : .Dan = 1 : .ColSpan = 2
                             .CellStyleNm = C_STYLENAME_SUNPOU : .ValueAsNewRow = Decimal.Zero
-                        Case SpreadFieldId.JyutyuSuuSun
+                        Case SpreadFieldId.KOUSA_2_P
                             .Retu = 6 : .Dan = 2
                             .CellStyleNm = C_STYLENAME_KOUSA : .ValueAsNewRow = 0
-                        Case SpreadFieldId.ZakuSuuSun
+                        Case SpreadFieldId.KOUSA_2_N
                             .Retu = 7 : .Dan = 2
                             .CellStyleNm = C_STYLENAME_KOUSA : .ValueAsNewRow = 0
-                        Case SpreadFieldId.HikiateSuu
+                        Case SpreadFieldId.SUNPOU_3
                             .Retu = 8 : .Dan = 1 : .ColSpan = 2
                             .CellStyleNm = C_STYLENAME_SUNPOU : .ValueAsNewRow = Decimal.Zero
-                        Case SpreadFieldId.HikiateSuuSun
+                        Case SpreadFieldId.KOUSA_3_P
                             .Retu = 8 : .Dan = 2
                             .CellStyleNm = C_STYLENAME_KOUSA : .ValueAsNewRow = 0
-                        Case SpreadFieldId.minyuukaSuuSun
+                        Case SpreadFieldId.KOUSA_3_N
                             .Retu = 9 : .Dan = 2
                             .CellStyleNm = C_STYLENAME_KOUSA : .ValueAsNewRow = 0
-                        Case SpreadFieldId.Tani
+                        Case SpreadFieldId.TANI_JUR
                             .Retu = 10 : .Dan = 0 : .ColSpan = 2
                             .CellStyleNm = C_STYLENAME_TANIJUR : .ValueAsNewRow = Decimal.Zero
-                        Case SpreadFieldId.Suu
+                        Case SpreadFieldId.SUNPOU_4
                             .Retu = 10 : .Dan = 1 : .ColSpan = 2
                             .CellStyleNm = C_STYLENAME_SUNPOU : .ValueAsNewRow = Decimal.Zero
-                        Case SpreadFieldId.SuuSun
+                        Case SpreadFieldId.KOUSA_4_P
                             .Retu = 10 : .Dan = 2
                             .CellStyleNm = C_STYLENAME_KOUSA : .ValueAsNewRow = 0
-                        Case SpreadFieldId.IriSuuSun
+                        Case SpreadFieldId.KOUSA_4_N
                             .Retu = 11 : .Dan = 2
                             .CellStyleNm = C_STYLENAME_KOUSA : .ValueAsNewRow = 0
-                        Case SpreadFieldId.Sur
+                        Case SpreadFieldId.INSU
                             .Retu = 12 : .Dan = 0
                             .CellStyleNm = C_STYLENAME_SUR : .ValueAsNewRow = Decimal.Zero
-                        Case SpreadFieldId.TaniSur
+                        Case SpreadFieldId.JUR
                             .Retu = 12 : .Dan = 1
                             .CellStyleNm = C_STYLENAME_JUR : .ValueAsNewRow = Decimal.Zero
-                        Case SpreadFieldId.JyutyuHinmei1
+                        Case SpreadFieldId.SOUKO_CD
                             .Retu = 13 : .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                        Case SpreadFieldId.JyutyuHinmei2
+                        Case SpreadFieldId.SOUKO_RM
                             .Retu = 13 : .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                        Case SpreadFieldId.JyutyuHizuke
+                        Case SpreadFieldId.NOUKI_YMD
                             .Retu = 14 : .Dan = 1
                             .CellStyleNm = C_STYLENAME_YMD : .ValueAsNewRow = ""
-                        Case SpreadFieldId.KizaituNo
+                        Case SpreadFieldId.JYU_HIKIATE_FL
                             .Retu = 15 : .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT_MID : .ValueAsNewRow = ""
-                        Case SpreadFieldId.UtiriHinmeiCd
+                        Case SpreadFieldId.G_TANKA_KBN
                             .Retu = 16 : .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT_MID : .ValueAsNewRow = ""
-                        Case SpreadFieldId.UtiriHinmeiSybt
+                        Case SpreadFieldId.TANKA_KBN
                             .Retu = 16 : .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT_MID : .ValueAsNewRow = ""
-                        Case SpreadFieldId.UtiriHinmei
+                        Case SpreadFieldId.SUR_TANI_NM
                             .Retu = 17 : .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                        Case SpreadFieldId.YusenTanatiFl
+                        Case SpreadFieldId.CHOKUSO_FL
                             .Retu = 17 : .Dan = 1
                             .CellStyleNm = C_STYLENAME_CHK : .ValueAsNewRow = False
                             .CanEditAsNewRow = False
-                        Case SpreadFieldId.Nagasa
+                        Case SpreadFieldId.JYU_NAGASA
                             .Retu = 18 : .Dan = 0
                             .CellStyleNm = C_STYLENAME_NAGASA : .ValueAsNewRow = Decimal.Zero
-                        Case SpreadFieldId.JyuryouTaniSur
+                        Case SpreadFieldId.SUR
                             .Retu = 18 : .Dan = 1
                             .CellStyleNm = C_STYLENAME_JYU_SUR : .ValueAsNewRow = Decimal.Zero
-                        Case SpreadFieldId.Tanka
+                        Case SpreadFieldId.GENTANKA
                             .Retu = 19 : .Dan = 0
                             .CellStyleNm = C_STYLENAME_TANKA : .ValueAsNewRow = Decimal.Zero
-                        Case SpreadFieldId.GenkaTanka
+                        Case SpreadFieldId.TANKA
                             .Retu = 19 : .Dan = 1
                             .CellStyleNm = C_STYLENAME_TANKA : .ValueAsNewRow = Decimal.Zero
-                        Case SpreadFieldId.Kingaku
+                        Case SpreadFieldId.GENKA
                             .Retu = 20 : .Dan = 0
                             .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = Decimal.Zero
-                        Case SpreadFieldId.Arari
+                        Case SpreadFieldId.KIN
                             .Retu = 20 : .Dan = 1
                             .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = Decimal.Zero
-                        Case SpreadFieldId.Bikou
+                        Case SpreadFieldId.BIKOU
                             .Retu = 21 : .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
                             .CanEditAsNewRow = True
-                        Case SpreadFieldId.Bikou2
+                        Case SpreadFieldId.SIRSK_RM
                             .Retu = 21 : .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                        Case SpreadFieldId.SakujoFlg
+                        Case SpreadFieldId.CHECK_MK
                             .Retu = 22 : .Dan = 0
                             .CellStyleNm = C_STYLENAME_CHK : .ValueAsNewRow = False
                             .CanEditAsNewRow = True
-                        Case SpreadFieldId.SakujoTimeStamp
+                        Case SpreadFieldId.HIN_SYU_RM
                             .Retu = 22 : .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                        Case SpreadFieldId.GenkaHouCd
+                        Case SpreadFieldId.KAZEI_RM
                             .Retu = 23 : .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
                         ' An index from 0 to 40 that matches no case above returns -255 with the
@@ -212,14 +212,14 @@ Partial Public Class OrderInputForm
                         ' Initialize gave them.
                         Case Else
                             If gunyUSE_KOUSA = 0 Then
-                                If LM_Index = SpreadFieldId.MoushiIreSuuSun OrElse
-                                   LM_Index = SpreadFieldId.hiteiSuu OrElse
-                                   LM_Index = SpreadFieldId.JyutyuSuuSun OrElse
-                                   LM_Index = SpreadFieldId.ZakuSuuSun OrElse
-                                   LM_Index = SpreadFieldId.HikiateSuuSun OrElse
-                                   LM_Index = SpreadFieldId.minyuukaSuuSun OrElse
-                                   LM_Index = SpreadFieldId.SuuSun OrElse
-                                   LM_Index = SpreadFieldId.IriSuuSun Then
+                                If LM_Index = SpreadFieldId.KOUSA_1_P OrElse
+                                   LM_Index = SpreadFieldId.KOUSA_1_N OrElse
+                                   LM_Index = SpreadFieldId.KOUSA_2_P OrElse
+                                   LM_Index = SpreadFieldId.KOUSA_2_N OrElse
+                                   LM_Index = SpreadFieldId.KOUSA_3_P OrElse
+                                   LM_Index = SpreadFieldId.KOUSA_3_N OrElse
+                                   LM_Index = SpreadFieldId.KOUSA_4_P OrElse
+                                   LM_Index = SpreadFieldId.KOUSA_4_N Then
                                     'Skip (無処理)
                                 Else
                                     PO_ErrMsg = "スプレッド項目情報の設定ロジックに不具合がありました。（→ SetSpdFldInfo）" & vbNewLine &
@@ -272,77 +272,77 @@ Partial Public Class OrderInputForm
                     ' numeric values of the fldAll members must therefore equal the indices 41 to
                     ' 76, or a field gets the wrong style and default.
                     Select Case LM_Index
-                        Case fldAll.Denpyou_ID
+                        Case SpreadFieldId.JMEI_SEQ
                             .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = 0
-                        Case fldAll.Meisai_ID
+                        Case SpreadFieldId.MDATA_NO
                             .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = 0
-                        Case fldAll.Meisai_Row
+                        Case SpreadFieldId.MIT_NO
                             .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                        Case fldAll.ZenZaikoSu
+                        Case SpreadFieldId.MMEI_SEQ_for_JyuSumiFlUpd
                             .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = 0
-                        Case fldAll.Futai_Su
+                        Case SpreadFieldId.RelayCutMeiCnt
                             .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = 0
-                        Case fldAll.Zentyou_Su
+                        Case SpreadFieldId.RelayPrdMeiCnt
                             .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = 0
-                        Case fldAll.Zennouki
+                        Case SpreadFieldId.DENKU_CD
                             .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                        Case fldAll.Zendeki
+                        Case SpreadFieldId.KAZEI_CD
                             .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                        Case fldAll.Zensyukka_Hurawari
+                        Case SpreadFieldId.ZEIRIT
                             .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = 0
-                        Case fldAll.Konnyuukin
+                        Case SpreadFieldId.ZEIOFF
                             .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = Decimal.Zero
-                        Case fldAll.Konzaikin
+                        Case SpreadFieldId.ZEI
                             .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = Decimal.Zero
-                        Case fldAll.Heikinnkaritu
+                        Case SpreadFieldId.GEN_ZEIOFF
                             .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = Decimal.Zero
-                        Case fldAll.Sitamiti
+                        Case SpreadFieldId.GEN_ZEI
                             .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = Decimal.Zero
-                        Case fldAll.Row
+                        Case SpreadFieldId.HIN_SYU_CD
                             .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                        Case fldAll.uritann_Hcd
+                        Case SpreadFieldId.HIN_SYU_BNR
                             .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                        Case fldAll.uritann_Henkoujikoku
+                        Case SpreadFieldId.SIRSK_CD
                             .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                        Case fldAll.DtSyukkasu
+                        Case SpreadFieldId.HDATA_NO
                             .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = 0
-                        Case fldAll.Syukkasu_Mi
+                        Case SpreadFieldId.SYUKKA_FL
                             .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = FKDef.genmSyukkaFl.Mi
-                        Case fldAll.Zaikosu_Mi
+                        Case SpreadFieldId.SyukkaCnt
                             .CellStyleNm = C_STYLENAME_SUR : .ValueAsNewRow = 0
-                        Case fldAll.Zaikoyouhi
+                        Case SpreadFieldId.Hin_JIGYOU_CD
                             .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                        Case fldAll.Zaikoyouhi_Henko
+                        Case SpreadFieldId.Hin_ZAIKO_YOUHI
                             .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = FKDef.genmZaikoYouhi.NotNeed
-                        Case fldAll.Genkahou
+                        Case SpreadFieldId.Hin_GENKA_HOU
                             .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = FKDef.genmGenkaHou.StandardCost
-                        Case fldAll.Surkanrikbn
+                        Case SpreadFieldId.Hin_SUR_KANRI_KBN
                             .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = FKDef.genmSurKanriKbn.KanriSur
-                        Case fldAll.KngHsuFl
+                        Case SpreadFieldId.Hin_KNG_HSU_FL
                             .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = FKDef.genmKngHsuFl.Down
-                        Case fldAll.UritankaMototan
+                        Case SpreadFieldId.SurGenTnk_Standard
                             .CellStyleNm = C_STYLENAME_TANKA : .ValueAsNewRow = Decimal.Zero
-                        Case fldAll.UritankaHiraganatan
+                        Case SpreadFieldId.JurGenTnk_Standard
                             .CellStyleNm = C_STYLENAME_TANKA : .ValueAsNewRow = Decimal.Zero
-                        Case fldAll.UriTankaMaedori
+                        Case SpreadFieldId.SurZaikoTnk
                             .CellStyleNm = C_STYLENAME_TANKA : .ValueAsNewRow = Decimal.Zero
-                        Case fldAll.UriTankaMaedori_symbol
+                        Case SpreadFieldId.JurZaikoTnk
                             .CellStyleNm = C_STYLENAME_TANKA : .ValueAsNewRow = Decimal.Zero
-                        Case fldAll.HikiateSu
+                        Case SpreadFieldId.Kou_HIJYU
                             .CellStyleNm = C_STYLENAME_HIJYU : .ValueAsNewRow = Decimal.Zero
-                        Case fldAll.MetukeSu
+                        Case SpreadFieldId.Hyo_METUKE
                             .CellStyleNm = C_STYLENAME_METUKE : .ValueAsNewRow = Decimal.Zero
-                        Case fldAll.DtLotFl
+                        Case SpreadFieldId.Hin_LOT_FL
                             .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = FKDef.genmLotFl.Normal
-                        Case fldAll.DtJuryouHasuFl
+                        Case SpreadFieldId.Hin_JUR_HSU_FL
                             .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = FKDef.genmJurHsuFl.MarumeJis
-                        Case fldAll.DtHachuu_no
+                        Case SpreadFieldId.Hin_KOUSYU_CD
                             .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                        Case fldAll.DtHachuu_gyou_no
+                        Case SpreadFieldId.Hin_KEIJOU_CD
                             .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                        Case fldAll.DtShiiresaki_cd
+                        Case SpreadFieldId.Kei_JUR_KEI_FL
                             .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = 0
-                        Case fldAll.Genka_tanka
+                        Case SpreadFieldId.YukoZaikoListIndex
                             .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = -1
                         ' Any hidden index without a case stops setup, and the function returns
                         ' -255 with the mismatch message. A new enum member in this range needs
@@ -433,7 +433,7 @@ Partial Public Class OrderInputForm
             If gunyUSE_SUNPOU_3 = 0 Then
                 ' The header cell is found through the Dan and Retu set in SetSpdInfo, so that
                 ' must run before this. The column header needs at least three rows.
-                With m_SpdInfo.Fld(SpreadFieldId.HikiateSuu)
+                With m_SpdInfo.Fld(SpreadFieldId.SUNPOU_3)
                     ' IsYuko, IsDisp and IsSkip are changed together so the field is out of use,
                     ' out of view and out of the cursor path at once.
                     .IsYuko = False
@@ -443,7 +443,7 @@ Partial Public Class OrderInputForm
                     spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""
                 End With
 
-                With m_SpdInfo.Fld(SpreadFieldId.HikiateSuuSun)
+                With m_SpdInfo.Fld(SpreadFieldId.KOUSA_3_P)
                     .IsYuko = False
                     .IsDisp = False
                     .IsSkip = True
@@ -451,7 +451,7 @@ Partial Public Class OrderInputForm
                     spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""
                 End With
 
-                With m_SpdInfo.Fld(SpreadFieldId.minyuukaSuuSun)
+                With m_SpdInfo.Fld(SpreadFieldId.KOUSA_3_N)
                     .IsYuko = False
                     .IsDisp = False
                     .IsSkip = True
@@ -485,7 +485,7 @@ Partial Public Class OrderInputForm
 
             PO_ErrMsg = ""
 
-            With m_SpdInfo.Fld(SpreadFieldId.StanGoukei)
+            With m_SpdInfo.Fld(SpreadFieldId.KIKAKU)
                 ' The StanGoukei header caption is always taken from gstrKIKAKU_TITLE, whatever
                 ' the feature settings are.
                 spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = gstrKIKAKU_TITLE
@@ -494,7 +494,7 @@ Partial Public Class OrderInputForm
             ' Any value other than genmKyokaKbn.Ari hides JyutyuHinmei1 and blanks its header
             ' cell.
             If gunyUSE_SOUKO <> genmKyokaKbn.Ari Then
-                With m_SpdInfo.Fld(SpreadFieldId.JyutyuHinmei1)
+                With m_SpdInfo.Fld(SpreadFieldId.SOUKO_CD)
                     .IsYuko = False : .IsDisp = False : .IsSkip = True
 
                     spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""
@@ -565,7 +565,7 @@ Partial Public Class OrderInputForm
             '-----<納期明細>-----
             If gkinoJYU_USE_NOUKIMEISAI = False Then
                 ' Hiding the field also blanks its header cell, so the column shows no caption.
-                With m_SpdInfo.Fld(SpreadFieldId.JyutyuHizuke)
+                With m_SpdInfo.Fld(SpreadFieldId.NOUKI_YMD)
                     .IsYuko = False : .IsDisp = False : .IsSkip = True
 
                     spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""

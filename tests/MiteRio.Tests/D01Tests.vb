@@ -1,17 +1,33 @@
+Imports System.Reflection
+Imports System.Windows.Forms
 Imports Xunit
 
 ''' <summary>
-''' D01 見積入力: 見積伝票の登録・検索・読込・削除（CLS_D01_Mit、画面・伝票インポート(C22)と同じ呼び方）
+''' D01 見積入力: 見積伝票の登録・検索・読込・削除（CLS_D01_Mit、画面・伝票インポート(C22)と同じ呼び方）と、
+''' 画面 FRM_D01_001 の手順（Load → 得意先で SubModeAdd_2 → 明細入力 → SubDataInsert、見積Noで SubModeEdit_2 →
+''' SubDataUpdate、削除は確認の後に走る bgwKousin_DoWork）を画面と同じ順に呼ぶ（C# の private なので reflection で）。
 ''' </summary>
 Public Class D01Tests
     Implements IDisposable
 
     Private Const C_TOKSK As String = "T01TEST"
     Private ReadOnly m_cls As CLS_D01_Mit
+    Private m_C03DataNo As Integer = -1
+    Private m_C03EiqNo As Integer
 
     Public Sub New()
         ProgramRunner.InitFK01()
+        Dim msg As String = ""
+        Assert.True(FK01.FK01_GetUnyoInfoComm(msg) = 0, msg)
+        FK01.gstrPgID = "D01"
         Cleanup()
+        '採番(見積 C)の現在値を控え、Dispose で戻す
+        Dim ds As DataSet = Nothing
+        FK01.gcnnMain.ExecuteAdapter("SELECT DATA_NO, EIQ_NO FROM C03_SAIBANOYA WHERE KAISYA_CD = '0001' AND DEN_BNR_CD = 'C'", ds, "")
+        m_C03DataNo = CInt(ds.Tables(0).Rows(0)("DATA_NO"))
+        m_C03EiqNo = CInt(ds.Tables(0).Rows(0)("EIQ_NO"))
+        FK01.gcnnMain.RunSql("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, SEQSK_CD, EIG_TNT_CD, SIYO_KBN) VALUES ('0001', '" & C_TOKSK & "', N'テスト得意先', N'テスト', '" & C_TOKSK & "', '9999', 1)")
+        FK01.gcnnMain.RunSql("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM) VALUES ('0001', 'TD01HINA', N'D01品A'), ('0001', 'TD01HINB', N'D01品B')")
         m_cls = New CLS_D01_Mit(FK01.gcnnMain)
     End Sub
 
@@ -21,10 +37,17 @@ Public Class D01Tests
         FK01.gcnnMain.RunSql("DELETE FROM DR01_MIT_HD_LOG" & w)
         FK01.gcnnMain.RunSql("DELETE FROM D02_MIT_BD" & w)
         FK01.gcnnMain.RunSql("DELETE FROM D01_MIT_HD WHERE KAISYA_CD = '0001' AND TOKSK_CD = '" & C_TOKSK & "'")
+        FK01.gcnnMain.RunSql("DELETE FROM DR02_MIT_BD_LOG WHERE KAISYA_CD = '0001' AND MDATA_NO IN (SELECT MDATA_NO FROM DR01_MIT_HD_LOG WHERE KAISYA_CD = '0001' AND TOKSK_CD = '" & C_TOKSK & "')")
+        FK01.gcnnMain.RunSql("DELETE FROM DR01_MIT_HD_LOG WHERE KAISYA_CD = '0001' AND TOKSK_CD = '" & C_TOKSK & "'")
+        FK01.gcnnMain.RunSql("DELETE FROM M32_TOKSK WHERE KAISYA_CD = '0001' AND TOKSK_CD = '" & C_TOKSK & "'")
+        FK01.gcnnMain.RunSql("DELETE FROM M52_HIN WHERE KAISYA_CD = '0001' AND HIN_CD IN ('TD01HINA', 'TD01HINB')")
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Cleanup()
+        If m_C03DataNo >= 0 Then
+            FK01.gcnnMain.RunSql("UPDATE C03_SAIBANOYA SET DATA_NO = " & m_C03DataNo & ", EIQ_NO = " & m_C03EiqNo & " WHERE KAISYA_CD = '0001' AND DEN_BNR_CD = 'C'")
+        End If
     End Sub
 
     Private Function NewSlip(ByVal PI_MitNo As String, ParamArray PI_Kin() As Decimal) As CLS_D01_Mit.gtypMitHd
@@ -87,5 +110,124 @@ Public Class D01Tests
         '削除済みの伝票は読めない(15)
         Assert.Equal(15, m_cls.GetOneDenpyo(hd1.MDATA_NO, one, msg, False))
     End Sub
+
+#Region "画面 FRM_D01_001"
+    Private Shared Function CallForm(ByVal f As Form, ByVal name As String, ByVal ParamArray args() As Object) As Object
+        Return f.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(f, args)
+    End Function
+
+    Private Shared Function FieldOf(ByVal f As Form, ByVal name As String) As Object
+        Return f.GetType().GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)
+    End Function
+
+    Private Shared Function Nested(ByVal f As Form, ByVal enm As String, ByVal name As String) As Object
+        Return [Enum].Parse(f.GetType().GetNestedType(enm, BindingFlags.NonPublic), name)
+    End Function
+
+    Private Shared Function Scalar(ByVal PI_Sql As String) As Object
+        Dim ds As New DataSet
+        Assert.True(FK01.gcnnMain.ExecuteAdapter(PI_Sql, ds, "") = Com01Def.Com01Err.Ok, PI_Sql)
+        Return ds.Tables(0).Rows(0)(0)
+    End Function
+
+    ''' <summary>明細１行（伝区は新しい行の初期値）：商品コード・品名・員数と見積数量・単価・金額</summary>
+    Private Shared Sub PutLine(ByVal f As FRM_D01_001, ByVal row As Integer, ByVal hinNm As String, ByVal sur As Decimal, ByVal tanka As Decimal)
+        CallForm(f, "SetS", f.spd1_Main, row, Nested(f, "fldId", "HIN_CD"), If(hinNm.EndsWith("A"), "TD01HINA", "TD01HINB"))
+        CallForm(f, "SetS", f.spd1_Main, row, Nested(f, "fldId", "HIN_NM1"), hinNm)
+        CallForm(f, "SetD", f.spd1_Main, row, Nested(f, "fldId", "INSU"), sur)
+        CallForm(f, "SetD", f.spd1_Main, row, Nested(f, "fldId", "SUR"), sur)
+        CallForm(f, "SetD", f.spd1_Main, row, Nested(f, "fldId", "TANKA"), tanka)
+        CallForm(f, "SetD", f.spd1_Main, row, Nested(f, "fldId", "KIN"), sur * tanka)
+        CallForm(f, "RefreshTotal", -1)   '明細入力の後と同じく合計を取り直す
+    End Sub
+
+    ''' <summary>画面の更新処理を呼び、バックグラウンド更新の終わり（RunWorkerCompleted → SubAfterKousinBtn）まで画面のメッセージを回す</summary>
+    Private Shared Function Kousin(ByVal f As FRM_D01_001, ByVal name As String) As String
+        CallForm(f, name)
+        Dim limit As DateTime = Now.AddSeconds(60)
+        Do While f.bgwKousin.IsBusy AndAlso Now < limit
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+        For i As Integer = 1 To 20
+            Application.DoEvents()
+        Next
+        Dim bg As Object = FieldOf(f, "m_BgKousin")
+        Return bg.GetType().GetField("Result").GetValue(bg).ToString() & " " & CStr(bg.GetType().GetField("ErrMsg").GetValue(bg))
+    End Function
+
+    Private Shared Sub OpenMit(ByVal f As FRM_D01_001, ByVal mode1 As String, ByVal mode2 As String, ByVal mitNo As String)
+        CallForm(f, "SubModeEdit_1", Nested(f, "MyMode", mode1))
+        f.txtMitNo.Text = mitNo
+        Assert.True(CBool(CallForm(f, "FindMitByNo", mitNo)))
+        CallForm(f, "SubModeEdit_2", Nested(f, "MyMode", mode2))
+        Assert.Equal(mode2, FieldOf(f, "m_Mode").ToString())
+    End Sub
+
+    <Fact>
+    Public Sub Form_registers_shows_changes_and_deletes_a_quotation()
+        Using f As New FRM_D01_001()
+            f.Show()
+            Assert.Equal("Add_1", FieldOf(f, "m_Mode").ToString())
+            Const danSuu As Integer = 3
+            Dim w As String = " FROM D02_MIT_BD WHERE KAISYA_CD = '0001' AND MDATA_NO IN (SELECT MDATA_NO FROM D01_MIT_HD WHERE KAISYA_CD = '0001' AND TOKSK_CD = '" & C_TOKSK & "')"
+
+            '新規：得意先 → ２明細 → 更新(F5)
+            f.txtTokskCd.Text = C_TOKSK
+            f.txtTokskCd.Modified = True
+            CallForm(f, "txtTokskCd_Validating", f.txtTokskCd, Nothing)
+            Assert.Equal("テスト得意先", f.txtTokskNm1.Text)
+            CallForm(f, "SubModeAdd_2")
+            Assert.Equal("Add_2", FieldOf(f, "m_Mode").ToString())
+            PutLine(f, 0, "D01品A", 2D, 1500D)
+            CallForm(f, "SpdAddNewRow", danSuu)      '入力行に書くと次の入力行が足される（CellUpdateFromEditor）
+            CallForm(f, "SpdAddNewRow", 2 * danSuu)
+            PutLine(f, danSuu, "D01品B", 1D, 800D)
+            Assert.Equal("Ok ", Kousin(f, "SubDataInsert"))
+            Assert.Equal("Add_1", FieldOf(f, "m_Mode").ToString())
+            Dim mitNo As String = CStr(Scalar("SELECT MIT_NO FROM D01_MIT_HD WHERE KAISYA_CD = '0001' AND TOKSK_CD = '" & C_TOKSK & "'")).Trim()
+            Dim mdataNo As Integer = CInt(Scalar("SELECT MDATA_NO FROM D01_MIT_HD WHERE KAISYA_CD = '0001' AND TOKSK_CD = '" & C_TOKSK & "'"))
+            Assert.Equal(2, CInt(Scalar("SELECT COUNT(*)" & w)))
+            Assert.Equal(3800D, CDec(Scalar("SELECT SUM(KIN)" & w)))
+
+            '修正：見積Noで読み込み → ２行目の単価を変えて更新
+            OpenMit(f, "Edit_1", "Edit_2", mitNo)
+            Assert.Equal("D01品A", CStr(CallForm(f, "GetS", 0, Nested(f, "fldId", "HIN_NM1"))).Trim())
+            Assert.Equal(800D, CDec(CallForm(f, "GetD", danSuu, Nested(f, "fldId", "TANKA"))))
+            Assert.Equal(3800D, CDec(f.lblInpKinSum.Text))
+            PutLine(f, danSuu, "D01品B", 1D, 1000D)
+            Assert.Equal("Ok ", Kousin(f, "SubDataUpdate"))
+            Assert.Equal(2, CInt(Scalar("SELECT COUNT(*)" & w)))
+            Assert.Equal(4000D, CDec(Scalar("SELECT SUM(KIN)" & w)))
+
+            '削除：削除モードで読み込み、画面の削除処理（確認の後に走る bgwKousin_DoWork）
+            OpenMit(f, "Delete_1", "Delete_2", mitNo)
+            '（構造体は ValueType で受けて書き換える：Object で受けると VB が複製するため）
+            Dim bg As ValueType = CType(FieldOf(f, "m_BgKousin"), ValueType)
+            bg.GetType().GetField("TaskType").SetValue(bg, Nested(f, "bgKousinType", "DataDelete"))
+            bg.GetType().GetField("MntYmd").SetValue(bg, FK01.gcnnMain.GetSvrTime(False))
+            f.GetType().GetField("m_BgKousin", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(f, bg)
+            CallForm(f, "bgwKousin_DoWork", f.bgwKousin, Nothing)
+            Dim res As ValueType = CType(FieldOf(f, "m_BgKousin"), ValueType)
+            Assert.Equal("Ok", res.GetType().GetField("Result").GetValue(res).ToString())
+            Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM D01_MIT_HD WHERE KAISYA_CD = '0001' AND TOKSK_CD = '" & C_TOKSK & "'")))
+            Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM D02_MIT_BD WHERE KAISYA_CD = '0001' AND MDATA_NO = " & mdataNo)))
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Form_refuses_an_empty_customer()
+        Using f As New FRM_D01_001()
+            f.Show()
+            f.txtTokskCd.Text = ""
+            Dim args() As Object = {Nothing, ""}
+            Assert.Equal(-255, CInt(CallForm(f, "ErrCheck_Add_1", args)))
+            Assert.Equal("得意先ｺｰﾄﾞを入力して下さい。", CStr(args(1)))
+            Assert.Same(f.txtTokskCd, args(0))
+            f.Close()
+        End Using
+    End Sub
+#End Region
 
 End Class

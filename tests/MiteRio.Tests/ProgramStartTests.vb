@@ -8,6 +8,8 @@ Public Class ProgramStartTests
 
     <Theory>
     <InlineData("M66")>
+    <InlineData("D01")>
+    <InlineData("D06")>
     <InlineData("D65")>
     <InlineData("D61")>
     <InlineData("D21")>
