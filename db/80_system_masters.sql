@@ -301,14 +301,16 @@ VALUES
 GO
 
 -- M01_KAZEI_HD / BD 課税区分 (tax categories): no program of the suite enters them; C22, D11, D31, D53 stop without a row.
--- Start rows: 001 課税 10% (施行 2019/10/01), 000 非課税.
+-- Start rows: 001 課税 10% (施行 2019/10/01), 000 非課税, 101 課税仕入 10% (ZEIBUN 2: the purchase slip lists only these).
 INSERT INTO M01_KAZEI_HD (KAZEI, HUKBN, KAZEI_NM, KAZEI_RM, SIKBN, SIYO_KBN, ZEIBUN, ZEIRIT_KBN, INPMAN)
 VALUES
 ('001', 1, N'課税10%', N'課10', 1, 1, 1, '01', '9999'),
-('000', 0, N'非課税', N'非', 0, 1, 1, '00', '9999')
+('000', 0, N'非課税', N'非', 0, 1, 1, '00', '9999'),
+('101', 1, N'課税仕入10%', N'仕10', 1, 1, 2, '01', '9999')
 GO
 INSERT INTO M01_KAZEI_BD (END_YMD, KAZEI, SEKOU, TIHOURT, ZEIRIT, INPMAN)
 VALUES
 ('99991231', '001', '20191001', 0, 10, '9999'),
-('99991231', '000', '20000101', 0, 0, '9999')
+('99991231', '000', '20000101', 0, 0, '9999'),
+('99991231', '101', '20191001', 0, 10, '9999')
 GO

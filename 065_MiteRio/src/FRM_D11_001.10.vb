@@ -133,76 +133,76 @@ Partial Public Class FRM_D11_001
 
                         ' Grid fields are only flagged in m_SpdInfo. No grid column is changed
                         ' here.
-                        m_SpdInfo.Fld(FK05.gtypSpdCol_Denku.Denku).IsSkip = True
+                        m_SpdInfo.Fld(fldId.DENKU_RM).IsSkip = True
 
                     Case "HIN_NM1"
-                        m_SpdInfo.Fld(FK05.gtypSpdCol_Denku.HinNm1).IsSkip = True
+                        m_SpdInfo.Fld(fldId.HIN_NM1).IsSkip = True
                     Case "KIKAKU"
-                        m_SpdInfo.Fld(FK05.gtypSpdCol_Denku.Kikaku).IsSkip = True
+                        m_SpdInfo.Fld(fldId.KIKAKU).IsSkip = True
                     Case "SOUKO_CD"
-                        m_SpdInfo.Fld(FK05.gtypSpdCol_Denku.SoukoCd).IsSkip = True
+                        m_SpdInfo.Fld(fldId.SOUKO_CD).IsSkip = True
                     Case "SUNPOU_1"
-                        m_SpdInfo.Fld(FK05.gtypSpdCol_Denku.Sunpou_1).IsSkip = True
+                        m_SpdInfo.Fld(fldId.SUNPOU_1).IsSkip = True
                     Case "SUNPOU_2"
-                        m_SpdInfo.Fld(FK05.gtypSpdCol_Denku.Sunpou_2).IsSkip = True
+                        m_SpdInfo.Fld(fldId.SUNPOU_2).IsSkip = True
                     Case "SUNPOU_3"
-                        m_SpdInfo.Fld(FK05.gtypSpdCol_Denku.Sunpou_3).IsSkip = True
+                        m_SpdInfo.Fld(fldId.SUNPOU_3).IsSkip = True
                     Case "SUNPOU_4"
-                        m_SpdInfo.Fld(FK05.gtypSpdCol_Denku.Sunpou_4).IsSkip = True
+                        m_SpdInfo.Fld(fldId.SUNPOU_4).IsSkip = True
                     Case "KOUSA_1_P"
-                        m_SpdInfo.Fld(FK05.gtypSpdCol_Denku.Kosa_1_P).IsSkip = True
+                        m_SpdInfo.Fld(fldId.KOUSA_1_P).IsSkip = True
                     Case "KOUSA_1_N"
-                        m_SpdInfo.Fld(FK05.gtypSpdCol_Denku.Kosa_1_N).IsSkip = True
+                        m_SpdInfo.Fld(fldId.KOUSA_1_N).IsSkip = True
                     Case "KOUSA_2_P"
-                        m_SpdInfo.Fld(FK05.gtypSpdCol_Denku.Kosa_2_P).IsSkip = True
+                        m_SpdInfo.Fld(fldId.KOUSA_2_P).IsSkip = True
                     Case "KOUSA_2_N"
-                        m_SpdInfo.Fld(FK05.gtypSpdCol_Denku.Kosa_2_N).IsSkip = True
+                        m_SpdInfo.Fld(fldId.KOUSA_2_N).IsSkip = True
                     Case "KOUSA_3_P"
-                        m_SpdInfo.Fld(FK05.gtypSpdCol_Denku.Kosa_3_P).IsSkip = True
+                        m_SpdInfo.Fld(fldId.KOUSA_3_P).IsSkip = True
                     Case "KOUSA_3_N"
-                        m_SpdInfo.Fld(FK05.gtypSpdCol_Denku.Kosa_3_N).IsSkip = True
+                        m_SpdInfo.Fld(fldId.KOUSA_3_N).IsSkip = True
                     Case "KOUSA_4_P"
-                        m_SpdInfo.Fld(FK05.gtypSpdCol_Denku.Kosa_4_P).IsSkip = True
+                        m_SpdInfo.Fld(fldId.KOUSA_4_P).IsSkip = True
                     Case "KOUSA_4_N"
-                        m_SpdInfo.Fld(FK05.gtypSpdCol_Denku.Kosa_4_N).IsSkip = True
+                        m_SpdInfo.Fld(fldId.KOUSA_4_N).IsSkip = True
                     Case "LOT_NO"
-                        m_SpdInfo.Fld(FK05.gtypSpdCol_Denku.LotNo).IsSkip = True
+                        m_SpdInfo.Fld(fldId.LOT_NO).IsSkip = True
                     Case "INSU"
-                        m_SpdInfo.Fld(FK05.gtypSpdCol_Denku.Insu).IsSkip = True
+                        m_SpdInfo.Fld(fldId.INSU).IsSkip = True
                     Case "SUR_TANI_NM"
-                        m_SpdInfo.Fld(FK05.gtypSpdCol_Denku.SurTani).IsSkip = True
+                        m_SpdInfo.Fld(fldId.SUR_TANI_NM).IsSkip = True
                     Case "JUR"
-                        m_SpdInfo.Fld(FK05.gtypSpdCol_Denku.Jur).IsSkip = True
+                        m_SpdInfo.Fld(fldId.JUR).IsSkip = True
                     Case "URI_NAGASA"
-                        m_SpdInfo.Fld(FK05.gtypSpdCol_Denku.UriNagasa).IsSkip = True
+                        m_SpdInfo.Fld(fldId.URI_NAGASA).IsSkip = True
                     Case "G_TANKA_KBN"
-                        m_SpdInfo.Fld(FK05.gtypSpdCol_Denku.GTankakbn).IsSkip = True
+                        m_SpdInfo.Fld(fldId.G_TANKA_KBN).IsSkip = True
                     Case "GENTANKA"
-                        m_SpdInfo.Fld(FK05.gtypSpdCol_Denku.GenTanka).IsSkip = True
+                        m_SpdInfo.Fld(fldId.GENTANKA).IsSkip = True
                     Case "GENKA"
-                        m_SpdInfo.Fld(FK05.gtypSpdCol_Denku.Genka).IsSkip = True
+                        m_SpdInfo.Fld(fldId.GENKA).IsSkip = True
                     Case "TANKA_KBN"
-                        m_SpdInfo.Fld(FK05.gtypSpdCol_Denku.TankaKbn).IsSkip = True
+                        m_SpdInfo.Fld(fldId.TANKA_KBN).IsSkip = True
                     Case "TANKA"
-                        m_SpdInfo.Fld(FK05.gtypSpdCol_Denku.Tanka).IsSkip = True
+                        m_SpdInfo.Fld(fldId.TANKA).IsSkip = True
                     Case "KIN"
-                        m_SpdInfo.Fld(FK05.gtypSpdCol_Denku.Kin).IsSkip = True
+                        m_SpdInfo.Fld(fldId.KIN).IsSkip = True
                     Case "BIKOU"
-                        m_SpdInfo.Fld(FK05.gtypSpdCol_Denku.Bikou).IsSkip = True
+                        m_SpdInfo.Fld(fldId.BIKOU).IsSkip = True
                     Case "SIRSK_CD"
-                        m_SpdInfo.Fld(FK05.gtypSpdCol_Denku.SirskCd).IsSkip = True
+                        m_SpdInfo.Fld(fldId.SIRSK_RM).IsSkip = True
                     Case "CHECK_MK"
-                        m_SpdInfo.Fld(FK05.gtypSpdCol_Denku.CheckMK).IsSkip = True
+                        m_SpdInfo.Fld(fldId.CHECK_MK).IsSkip = True
                     Case "CHOKUSO_FL"
-                        m_SpdInfo.Fld(FK05.gtypSpdCol_Denku.ChokusoFl).IsSkip = True
+                        m_SpdInfo.Fld(fldId.CHOKUSO_FL).IsSkip = True
                     Case "HIN_SYU_CD"
-                        m_SpdInfo.Fld(FK05.gtypSpdCol_Denku.HinSyu).IsSkip = True
+                        m_SpdInfo.Fld(fldId.HIN_SYU_RM).IsSkip = True
                     Case "CUT_KBN"
-                        m_SpdInfo.Fld(FK05.gtypSpdCol_Denku.Cut).IsSkip = True
+                        m_SpdInfo.Fld(fldId.CUT_KBN).IsSkip = True
                     Case "TANI_JUR"
-                        m_SpdInfo.Fld(FK05.gtypSpdCol_Denku.TaniJur).IsSkip = True
+                        m_SpdInfo.Fld(fldId.TANI_JUR).IsSkip = True
                     Case "KAZEI_CD"
-                        m_SpdInfo.Fld(FK05.gtypSpdCol_Denku.Zeikbn).IsSkip = True
+                        m_SpdInfo.Fld(fldId.KAZEI_RM).IsSkip = True
                     Case "IKKATUZEI"
                         txtZeiSum.TabStop = False
                 End Select
@@ -321,7 +321,7 @@ Partial Public Class FRM_D11_001
             ' lists must keep the same order. A category marked Both is always shown, a category
             ' with the requested flag is shown, and all others are hidden.
             Select Case m_DenkuUri(i).GENKAKE_FL
-                Case FKDef.genmGenKakeFl.Both
+                Case FKDef.genmGenKakeFl.None
                     cboEditor_Denku.Items(i).Visible = True
                 ' If PI_GenkakeFl is Both, only categories marked Both are shown, because the
                 ' first Case takes them.
@@ -375,8 +375,8 @@ Partial Public Class FRM_D11_001
                 .Columns(m_SpdInfo.ColCnt_Dsp, -1 + m_SpdInfo.ColCnt_All).Visible = False
 
                 ' These must be set before the blnCh01 pass so that their columns end up hidden.
-                m_SpdInfo.Fld(FK05.gtypSpdCol_Denku.PkiNo).IsDisp = False
-                m_SpdInfo.Fld(FK05.gtypSpdCol_Denku.Dummy).IsDisp = False
+                m_SpdInfo.Fld(fldId.ROW_NO).IsDisp = False
+                m_SpdInfo.Fld(fldId.ROW_NO).IsDisp = False
 
 
                 'システムに存在しない場合は消す
@@ -418,7 +418,7 @@ Partial Public Class FRM_D11_001
                         End If
                     End With
                     iCnt = iCnt + 1
-                Loop Until iCnt > FK05.gtypSpdCol_Denku.MaxCnt
+                Loop Until iCnt > (fldId.Count_Dsp - 1)
             End With
 
             ' Display columns claimed by no displayed field are hidden. Columns already hidden are

@@ -94,8 +94,8 @@ Partial Public Class FRM_D11_001
             ' stays 0, so no cell at a negative row is read.
             WORK_DEN_GYO = 0
             If tgtDanRow <> 0 Then
-                WORK_DEN_GYO = SpdComm.GetCellValue_Integer(spd1_Main, tgtDanRow - m_SpdInfo.DanSuu + m_SpdInfo.Fld(MyFields.WORK_DEN_GYO).Dan,
-                                                                       m_SpdInfo.Fld(MyFields.WORK_DEN_GYO).Retu)
+                WORK_DEN_GYO = SpdComm.GetCellValue_Integer(spd1_Main, tgtDanRow - m_SpdInfo.DanSuu + m_SpdInfo.Fld(fldId.WORK_DEN_GYO).Dan,
+                                                                       m_SpdInfo.Fld(fldId.WORK_DEN_GYO).Retu)
             End If
 
             '行複写
@@ -361,7 +361,7 @@ Partial Public Class FRM_D11_001
                     ' tax and the gross-profit, input-total and tax-total fields are hidden.
                     If PI_Mode <> MyMode.Add_2 And m_UriOld.DEN_NO = 999999999 Then
                         With spd1_Main
-                            .ColumnHeader.Cells(m_SpdInfo.Fld(MyFields.TAX_GK).Dan, m_SpdInfo.Fld(MyFields.TAX_GK).Retu).Value = "消費税額"
+                            .ColumnHeader.Cells(m_SpdInfo.Fld(fldId.KIN).Dan, m_SpdInfo.Fld(fldId.KIN).Retu).Value = "消費税額"
                         End With
                         lblArariGak_Title.Visible = False
                         lblArariGak.Visible = False
@@ -373,7 +373,7 @@ Partial Public Class FRM_D11_001
                         txtZeiSum.Visible = False
                     Else
                         With spd1_Main
-                            .ColumnHeader.Cells(m_SpdInfo.Fld(MyFields.TAX_GK).Dan, m_SpdInfo.Fld(MyFields.TAX_GK).Retu).Value = "売上金額"
+                            .ColumnHeader.Cells(m_SpdInfo.Fld(fldId.KIN).Dan, m_SpdInfo.Fld(fldId.KIN).Retu).Value = "売上金額"
                         End With
 
                         ' Gross-profit labels follow the gkinoURI_DISP_ARARI setting.

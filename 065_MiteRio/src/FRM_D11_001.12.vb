@@ -51,8 +51,8 @@ Partial Public Class FRM_D11_001
                 ' Tag holds the field index set at the end of SetEditor, so only the unit price
                 ' field reaches this branch. GENKA_TANKA shows a side button but is never opened
                 ' automatically.
-                Select Case CType(m_curEditor.Tag, gDefSpdMofidyFldType)
-                    Case gDefSpdMofidyFldType.tanka
+                Select Case CType(m_curEditor.Tag, fldId)
+                    Case fldId.TANKA
                         ' The lookup runs only when the editor really took focus, so calls with
                         ' PI_EditorFocus set to False never open it. The F4 press is passed
                         ' straight to the handler, not through the control's own key events.
@@ -112,13 +112,13 @@ Partial Public Class FRM_D11_001
             wwDenpyouSyubetu = ""
             ' Slip type of the same record. It decides below whether the item name editor gets a
             ' side button.
-            wwDenpyouSyubetu = SpdComm.GetCellValue_String(spd1_Main, wwRowNo + m_SpdInfo.Fld(D11_SPD_COL_IDX.DENPYOU_SYUBETU).Dan, m_SpdInfo.Fld(D11_SPD_COL_IDX.DENPYOU_SYUBETU).Retu)
+            wwDenpyouSyubetu = SpdComm.GetCellValue_String(spd1_Main, wwRowNo + m_SpdInfo.Fld(fldId.DENKU_CD).Dan, m_SpdInfo.Fld(fldId.DENKU_CD).Retu)
             ' A non-zero value here restricts the dropdown for KAZEI_KBN_CD.
-            wwEigyouTan = SpdComm.GetCellValue_Integer(spd1_Main, wwRowNo + m_SpdInfo.Fld(D11_SPD_COL_IDX.BUSYO_TANTOU_CD).Dan, m_SpdInfo.Fld(D11_SPD_COL_IDX.BUSYO_TANTOU_CD).Retu)
+            wwEigyouTan = SpdComm.GetCellValue_Integer(spd1_Main, wwRowNo + m_SpdInfo.Fld(fldId.BUSYO_TANTOU_CD).Dan, m_SpdInfo.Fld(fldId.BUSYO_TANTOU_CD).Retu)
 
             '伝票番号を入力するエリアの場合、テキストボックスを表示する。
             Select Case wwColNo
-                Case D11_SPD_COL_IDX.DENPYOU_NO
+                Case fldId.JYU_NO
                     If wwCellEditable = True Then
                         'テキストボックスの表示設定
                         With txtEditorStr_Cd
@@ -135,7 +135,7 @@ Partial Public Class FRM_D11_001
                         End With
                     End If
 
-                Case D11_SPD_COL_IDX.KAZEI_KBN_CD ''課税区分を表示する
+                Case fldId.KAZEI_RM ''課税区分を表示する
                     If wwCellEditable = True Then
                         ' The loop below only hides items and never shows any, so it has to run
                         ' after this call, which sets the starting visibility from GENKAKE_FL.
@@ -157,7 +157,7 @@ Partial Public Class FRM_D11_001
                         m_curEditor = cboEditor_Denku
                     End If
 
-                Case D11_SPD_COL_IDX.HINBAN_CD  '品番を表示する
+                Case fldId.HIN_CD  '品番を表示する
                     If wwCellEditable = True Then
                         With txtEditorStr_Cd
                             .MaxLength = 20
@@ -179,7 +179,7 @@ Partial Public Class FRM_D11_001
                         m_curEditor = txtEditorStr_Cd
                     End If
 
-                Case D11_SPD_COL_IDX.HINBAN_NAME  '品名を表示する
+                Case fldId.HIN_NM1  '品名を表示する
                     If wwCellEditable = True Then
                         With txtEditorStr_Nm
                             .MaxLength = 40
@@ -199,7 +199,7 @@ Partial Public Class FRM_D11_001
                         m_curEditor = txtEditorStr_Nm
                     End If
 
-                Case D11_SPD_COL_IDX.SAGYOU_BIKOU_NO  '作業備考NO
+                Case fldId.BIKOU  '作業備考NO
                     If wwCellEditable = True Then
                         With txtEditorStr_Nm
                             .MaxLength = 20
@@ -214,13 +214,13 @@ Partial Public Class FRM_D11_001
                         m_curEditor = txtEditorStr_Nm
                     End If
 
-                Case D11_SPD_COL_IDX.LOT_NO  '製造ﾛｯﾄNO
+                Case fldId.LOT_NO  '製造ﾛｯﾄNO
                     ' This is read on every visit to this field, even when no editor is chosen.
-                    Dim wwLotFlg As genmLotFl = SpdComm.GetCellValue_Integer(spd1_Main, wwRowNo + m_SpdInfo.Fld(D11_SPD_COL_IDX.HOJU_SEIZOU_FLG).Dan, m_SpdInfo.Fld(D11_SPD_COL_IDX.HOJU_SEIZOU_FLG).Retu)
+                    Dim wwLotFlg As genmLotFl = SpdComm.GetCellValue_Integer(spd1_Main, wwRowNo + m_SpdInfo.Fld(fldId.Hin_LOT_FL).Dan, m_SpdInfo.Fld(fldId.Hin_LOT_FL).Retu)
 
                     ' Besides being editable, the field must be marked both IsYuko and IsDisp in
                     ' the sheet layout.
-                    If wwCellEditable = True AndAlso m_SpdInfo.Fld(D11_SPD_COL_IDX.LOT_NO).IsYuko AndAlso m_SpdInfo.Fld(D11_SPD_COL_IDX.LOT_NO).IsDisp Then
+                    If wwCellEditable = True AndAlso m_SpdInfo.Fld(fldId.LOT_NO).IsYuko AndAlso m_SpdInfo.Fld(fldId.LOT_NO).IsDisp Then
                         With txtEditorStr_Nm
                             .MaxLength = 4
                             .ContentAlignment = ContentAlignment.MiddleLeft
@@ -240,9 +240,9 @@ Partial Public Class FRM_D11_001
                         m_curEditor = txtEditorStr_Nm
                     End If
 
-                Case D11_SPD_COL_IDX.SYLM_CD  '商流CD
+                Case fldId.SIRSK_RM  '商流CD
                     ' Same IsYuko and IsDisp requirement as LOT_NO.
-                    If wwCellEditable = True AndAlso m_SpdInfo.Fld(D11_SPD_COL_IDX.SYLM_CD).IsYuko AndAlso m_SpdInfo.Fld(D11_SPD_COL_IDX.SYLM_CD).IsDisp Then
+                    If wwCellEditable = True AndAlso m_SpdInfo.Fld(fldId.SIRSK_RM).IsYuko AndAlso m_SpdInfo.Fld(fldId.SIRSK_RM).IsDisp Then
                         With txtEditorStr_Cd
                             .MaxLength = 12
                             .ContentAlignment = ContentAlignment.MiddleLeft
@@ -257,7 +257,7 @@ Partial Public Class FRM_D11_001
                         m_curEditor = txtEditorStr_Cd
                     End If
 
-                Case D11_SPD_COL_IDX.SURYOU '数量を表示する
+                Case fldId.SUR '数量を表示する
                     If wwCellEditable = True Then
                         With txtEditorNum
                             ' Range is plus or minus 9,999,999. The seven input digits match the
@@ -275,12 +275,12 @@ Partial Public Class FRM_D11_001
                         m_curEditor = txtEditorNum
                     End If
 
-                Case D11_SPD_COL_IDX.TANI_CD  '単位CD
+                Case fldId.SUR_TANI_NM  '単位CD
                     If wwCellEditable = True Then
                         m_curEditor = cboEditor_Tani
                     End If
 
-                Case D11_SPD_COL_IDX.JUURYOU '重量
+                Case fldId.JUR '重量
                     If wwCellEditable = True Then
                         With txtEditorNum
                             .orgMinValue = -9999999D
@@ -293,7 +293,7 @@ Partial Public Class FRM_D11_001
                         End With
                         m_curEditor = txtEditorNum
                     End If
-                Case D11_SPD_COL_IDX.NAGASA '長さﾞ
+                Case fldId.URI_NAGASA '長さﾞ
                     If wwCellEditable = True Then
                         With txtEditorNum
                             .orgMinValue = -9999999D
@@ -307,7 +307,7 @@ Partial Public Class FRM_D11_001
                         m_curEditor = txtEditorNum
                     End If
 
-                Case D11_SPD_COL_IDX.KARI_HON_KBN '仮本区分
+                Case fldId.G_TANKA_KBN '仮本区分
                     If wwCellEditable = True Then
                         With txtEditorStr_Nm
                             ' One character, centred and limited by the Format string "A".
@@ -324,7 +324,7 @@ Partial Public Class FRM_D11_001
                         m_curEditor = txtEditorStr_Nm
                     End If
 
-                Case D11_SPD_COL_IDX.TANKA  '単価
+                Case fldId.TANKA  '単価
                     If wwCellEditable = True Then
                         With txtEditorNum
                             ' Range is plus or minus 999,999,999 with nine input digits.
@@ -340,7 +340,7 @@ Partial Public Class FRM_D11_001
                         m_curEditor = txtEditorNum
                     End If
 
-                Case D11_SPD_COL_IDX.KINGAKU_CHECK
+                Case fldId.KIN
                     If wwCellEditable = True Then
                         With txtEditorNum
                             .orgMinValue = -999999999D
@@ -355,7 +355,7 @@ Partial Public Class FRM_D11_001
                         End With
                         m_curEditor = txtEditorNum
                     End If
-                Case D11_SPD_COL_IDX.N_FUTAI_KBN
+                Case fldId.TANKA_KBN
                     If wwCellEditable = True Then
                         With txtEditorStr_Nm
                             .MaxLength = 1
@@ -370,7 +370,7 @@ Partial Public Class FRM_D11_001
                         m_curEditor = txtEditorStr_Nm
                     End If
 
-                Case D11_SPD_COL_IDX.GENKA_TANKA    '原価単価
+                Case fldId.GENTANKA    '原価単価
                     If wwCellEditable = True Then
                         With txtEditorNum
                             .orgMinValue = -999999999D
@@ -385,7 +385,7 @@ Partial Public Class FRM_D11_001
                         m_curEditor = txtEditorNum
                     End If
 
-                Case D11_SPD_COL_IDX.GENKA_KINGAKU  '原価金額
+                Case fldId.GENKA  '原価金額
                     If wwCellEditable = True Then
                         With txtEditorNum
                             .orgMinValue = -999999999D
@@ -399,7 +399,7 @@ Partial Public Class FRM_D11_001
                         m_curEditor = txtEditorNum
                     End If
 
-                Case D11_SPD_COL_IDX.TENPO_NO   ' 店所名
+                Case fldId.SOUKO_RM   ' 店所名
                     If wwCellEditable = True Then
                         With txtEditorStr_Nm
                             .MaxLength = 40
@@ -413,7 +413,7 @@ Partial Public Class FRM_D11_001
                         m_curEditor = txtEditorStr_Nm
                     End If
 
-                Case D11_SPD_COL_IDX.TENPO_CD   ' 店所CD
+                Case fldId.SOUKO_CD   ' 店所CD
                     If wwCellEditable = True Then
                         With txtEditorStr_Cd
 
@@ -434,12 +434,12 @@ Partial Public Class FRM_D11_001
                         m_curEditor = txtEditorStr_Cd
                     End If
 
-                Case D11_SPD_COL_IDX.HINSYU   '商品種別
+                Case fldId.HIN_SYU_RM   '商品種別
                     If wwCellEditable = True Then
                         m_curEditor = cboEditor_Hinsyu
                     End If
 
-                Case D11_SPD_COL_IDX.DENPYOU_GYOU 'No
+                Case fldId.JLINE_NO 'No
                     If wwCellEditable = True Then
                         With txtEditorStr_Nm
                             .MaxLength = 1
@@ -455,11 +455,11 @@ Partial Public Class FRM_D11_001
                         m_curEditor = txtEditorStr_Nm
                     End If
 
-                Case D11_SPD_COL_IDX.SAISYU_BANGOU
-                Case D11_SPD_COL_IDX.SAISYU_GYOU
+                Case fldId.SAISYU_BANGOU
+                Case fldId.SAISYU_GYOU
                     '経理システムの行番号
                     '同伝票の最終行の行番号なので、スプレッド上では編集しない
-                Case D11_SPD_COL_IDX.BUNRUI_NO_1, D11_SPD_COL_IDX.BUNRUI_NO_2, D11_SPD_COL_IDX.BUNRUI_NO_3, D11_SPD_COL_IDX.BUNRUI_NO_4
+                Case fldId.SUNPOU_1, fldId.SUNPOU_2, fldId.SUNPOU_3, fldId.SUNPOU_4
                     If wwCellEditable = True Then
                         With txtEditorNum
                             .orgMinValue = 0D
@@ -476,7 +476,7 @@ Partial Public Class FRM_D11_001
                     End If
 
                 ' These are plain numbers compared with wwColNo, so they do not follow any
-                ' renumbering of D11_SPD_COL_IDX. Range is 0 to 9.999, with one integer and three
+                ' renumbering of fldId. Range is 0 to 9.999, with one integer and three
                 ' decimal digits.
                 Case 13, 14, 16, 17, 19, 20, 22, 23
                     If wwCellEditable = True Then
@@ -492,7 +492,7 @@ Partial Public Class FRM_D11_001
                         m_curEditor = txtEditorNum
                     End If
 
-                Case D11_SPD_COL_IDX.BUNRUI_NO_5
+                Case fldId.TANI_JUR
                     If wwCellEditable = True Then
                         With txtEditorNum
                             .orgMinValue = 0D
@@ -506,7 +506,7 @@ Partial Public Class FRM_D11_001
                         End With
                         m_curEditor = txtEditorNum
                     End If
-                Case D11_SPD_COL_IDX.GENKA_FURI_KBN
+                Case fldId.KAZEI_RM
                     If wwCellEditable = True Then
                         ' GENKA_FURI_KBN uses cboEditor_Kazei, not a separate control.
                         m_curEditor = cboEditor_Kazei
@@ -527,7 +527,7 @@ Partial Public Class FRM_D11_001
 
             If m_curEditor IsNot Nothing Then
                 ' The field index is kept in Tag because ShowEditor casts it to
-                ' gDefSpdMofidyFldType and compares it with tanka to decide on the automatic price
+                ' fldId and compares it with tanka to decide on the automatic price
                 ' lookup. The numeric value of that member must therefore equal the TANKA field
                 ' index, or the lookup never opens.
                 m_curEditor.Tag = wwColNo

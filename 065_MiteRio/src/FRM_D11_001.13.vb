@@ -21,7 +21,7 @@ Partial Public Class FRM_D11_001
 
             ' The slip-type code is read from the D_M column of the current row group (offset by
             ' iDan), whatever cell is being edited, because it decides the sign rules below.
-            Dim strUri_DenKu As String = SpdComm.GetCellValue_String(spd1_Main, iDan + m_SpdInfo.Fld(type_Uri.D_M).Dan, m_SpdInfo.Fld(type_Uri.D_M).Retu)
+            Dim strUri_DenKu As String = SpdComm.GetCellValue_String(spd1_Main, iDan + m_SpdInfo.Fld(fldId.DENKU_CD).Dan, m_SpdInfo.Fld(fldId.DENKU_CD).Retu)
             ' This index is used both to read m_DenkuUri and, for the D field, as the combo's
             ' SelectedIndex, so the combo items must follow m_DenkuUri order.
             Dim iIdxUriDenKu As Integer = FK07.FK07_GetDenkuIdx(m_DenkuUri, strUri_DenKu)   '売上伝区のuIndex
@@ -32,10 +32,10 @@ Partial Public Class FRM_D11_001
                 Case "Ctl_GcColorText"
                     With CType(m_curEditor, Ctl_GcColorText)
                         'セルの内容に応じて書式設定を行う
-                        If iFld = type_Uri.hin_NM Then
+                        If iFld = fldId.HIN_NM1 Then
                             ' The product-name editor is filled from the hin_M cell of the same
                             ' row group, not from the cell under the editor.
-                            .Text = SpdComm.GetCellValue_String(spd1_Main, iDan + m_SpdInfo.Fld(type_Uri.hin_M).Dan, m_SpdInfo.Fld(type_Uri.hin_M).Retu)
+                            .Text = SpdComm.GetCellValue_String(spd1_Main, iDan + m_SpdInfo.Fld(fldId.HIN_NM1).Dan, m_SpdInfo.Fld(fldId.HIN_NM1).Retu)
                         Else
                             .Text = SpdComm.GetCellValue_String(spd1_Main, m_curRow, m_curCol)
                         End If
@@ -54,14 +54,14 @@ Partial Public Class FRM_D11_001
                     ' whatever the field or slip type.
                     If m_UriNew.DEN_NO <> 999999999 Then
                         Select Case iFld
-                            Case type_Uri.S_Carry, type_Uri.S_HON_TU, type_Uri.S_HOS_TU, type_Uri.S_RENZ_TU, type_Uri.S_BARA, type_Uri.S_HOJ_TU, type_Uri.S_KEI_TU, type_Uri.S_SURYO, type_Uri.TANK_NK, type_Uri.KINGAK, type_Uri.S_RITU, type_Uri.GAK_K, type_Uri.S_ZEI_TU
+                            Case fldId.SUNPOU_1, fldId.SUNPOU_2, fldId.SUNPOU_3, fldId.SUNPOU_4, fldId.KOUSA_1_P, fldId.KOUSA_2_P, fldId.KOUSA_3_P, fldId.KOUSA_4_P, fldId.GENTANKA, fldId.GENKA, fldId.TANI_JUR, fldId.KOUSA_1_N, fldId.KOUSA_2_N
 
                                 ' These fields get a Positive sign only for zero or more; a
                                 ' negative value leaves the sign at None.
                                 If decVal >= 0 Then
                                     enValueSign = GrapeCity.Win.Editors.ValueSignControl.Positive
                                 End If
-                            Case type_Uri.S_WG_TMP, type_Uri.I_HON_TU, type_Uri.G_SURYO    '負数の刻み、数量
+                            Case fldId.JUR, fldId.INSU, fldId.SUR    '負数の刻み、数量
 
                                 ' Negative is forced only when the slip type's quantity sign is -1
                                 ' and the cell holds zero or less; a positive value on such a slip
@@ -71,7 +71,7 @@ Partial Public Class FRM_D11_001
                                 Else
                                     enValueSign = GrapeCity.Win.Editors.ValueSignControl.None
                                 End If
-                            Case type_Uri.TANKA, type_Uri.NK_RITU   '負数の単価
+                            Case fldId.TANKA, fldId.URI_NAGASA   '負数の単価
 
                                 ' Same rule as quantities, but driven by the unit-price sign.
                                 If m_DenkuUri(iIdxUriDenKu).TANKA_FUGO = -1 AndAlso decVal <= 0 Then
@@ -79,7 +79,7 @@ Partial Public Class FRM_D11_001
                                 Else
                                     enValueSign = GrapeCity.Win.Editors.ValueSignControl.None
                                 End If
-                            Case type_Uri.SYO_ZEI, type_Uri.G_KINGAK          '負数の金額、消費税
+                            Case fldId.ZEI, fldId.KIN          '負数の金額、消費税
                                 Dim Fugo As Integer
                                 ' A signed quantity times a signed unit price gives the amount's
                                 ' sign: -1 * 1 = -1 (negative), -1 * -1 = 1 (none). If either sign
@@ -115,27 +115,27 @@ Partial Public Class FRM_D11_001
 
                 Case "Ctl_GcColorCombo"
                     Select Case iFld
-                        Case type_Uri.D
+                        Case fldId.DENKU_RM
                             iDenType = iIdxUriDenKu
                             With CType(m_curEditor, Ctl_GcColorCombo)
                                 .SelectedIndex = iDenType
                                 .Modified = False
                             End With
 
-                        Case type_Uri.D_NM1
+                        Case fldId.SUR_TANI_NM
                             With CType(m_curEditor, Ctl_GcColorCombo)
                                 .Text = SpdComm.GetCellValue_String(spd1_Main, m_curRow, m_curCol)
                                 .Modified = False
                             End With
-                        Case type_Uri.hinsyu_CD
-                            Dim strHinsyu As String = SpdComm.GetCellValue_String(spd1_Main, iDan + m_SpdInfo.Fld(type_Uri.hinsyu_M).Dan, m_SpdInfo.Fld(type_Uri.hinsyu_M).Retu)
+                        Case fldId.HIN_SYU_RM
+                            Dim strHinsyu As String = SpdComm.GetCellValue_String(spd1_Main, iDan + m_SpdInfo.Fld(fldId.HIN_SYU_CD).Dan, m_SpdInfo.Fld(fldId.HIN_SYU_CD).Retu)
                             Dim iIdxHnsyu As Integer = FK07.FK07_GetHinsyuIdx(m_Hinsyu, strHinsyu)
                             With CType(m_curEditor, Ctl_GcColorCombo)
                                 .SelectedIndex = iIdxHnsyu
                                 .Modified = False
                             End With
-                        Case type_Uri.Kazei_KB
-                            Dim strKazei As String = SpdComm.GetCellValue_String(spd1_Main, iDan + m_SpdInfo.Fld(type_Uri.Kazei_K).Dan, m_SpdInfo.Fld(type_Uri.Kazei_K).Retu)
+                        Case fldId.KAZEI_RM
+                            Dim strKazei As String = SpdComm.GetCellValue_String(spd1_Main, iDan + m_SpdInfo.Fld(fldId.KAZEI_CD).Dan, m_SpdInfo.Fld(fldId.KAZEI_CD).Retu)
                             Dim iIdxKazei As Integer = FK07.FK07_GetKazeiIdx(m_KazeiUri, strKazei)
                             With CType(m_curEditor, Ctl_GcColorCombo)
                                 .SelectedIndex = iIdxKazei

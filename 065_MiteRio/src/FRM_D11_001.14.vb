@@ -125,26 +125,26 @@ Partial Public Class FRM_D11_001
             If blnMod = False Then Exit Sub
 
             'カレントセルの順序区分を取得　ここからははるかにはやい
-            intLOT_JyutyuSIsuu = SpdComm.GetCellValue_Integer(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SLOT_JyutyuSIsuu).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SLOT_JyutyuSIsuu).Retu)
+            intLOT_JyutyuSIsuu = SpdComm.GetCellValue_Integer(spd1_Main, intDan + m_SpdInfo.Fld(fldId.JyuInsu).Dan, m_SpdInfo.Fld(fldId.JyuInsu).Retu)
 
-            intLOT_JyutyuSuryo = SpdComm.GetCellValue_Integer(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SLOT_JyutyuSuryo).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SLOT_JyutyuSuryo).Retu)
+            intLOT_JyutyuSuryo = SpdComm.GetCellValue_Integer(spd1_Main, intDan + m_SpdInfo.Fld(fldId.JyuSur).Dan, m_SpdInfo.Fld(fldId.JyuSur).Retu)
 
-            strDENKU = SpdComm.GetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SHIN_DenkuFl).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SHIN_DenkuFl).Retu)
-            strJGSECD = SpdComm.GetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_GtankakbnName).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_GtankakbnName).Retu)
-            decLSUNPOU_1 = SpdComm.GetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_SUNPOU_1).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_SUNPOU_1).Retu)
-            decLSUNPOU_2 = SpdComm.GetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_SUNPOU_2).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_SUNPOU_2).Retu)
-            decLSUNPOU_3 = SpdComm.GetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_SUNPOU_3).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_SUNPOU_3).Retu)
-            decLSUNPOU_4 = SpdComm.GetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_SUNPOU_4).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_SUNPOU_4).Retu)
+            strDENKU = SpdComm.GetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(fldId.DENKU_CD).Dan, m_SpdInfo.Fld(fldId.DENKU_CD).Retu)
+            strJGSECD = SpdComm.GetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(fldId.G_TANKA_KBN).Dan, m_SpdInfo.Fld(fldId.G_TANKA_KBN).Retu)
+            decLSUNPOU_1 = SpdComm.GetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(fldId.SUNPOU_1).Dan, m_SpdInfo.Fld(fldId.SUNPOU_1).Retu)
+            decLSUNPOU_2 = SpdComm.GetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(fldId.SUNPOU_2).Dan, m_SpdInfo.Fld(fldId.SUNPOU_2).Retu)
+            decLSUNPOU_3 = SpdComm.GetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(fldId.SUNPOU_3).Dan, m_SpdInfo.Fld(fldId.SUNPOU_3).Retu)
+            decLSUNPOU_4 = SpdComm.GetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(fldId.SUNPOU_4).Dan, m_SpdInfo.Fld(fldId.SUNPOU_4).Retu)
 
             FK07_GetDenkuIdx(m_DenkuUri, strDENKU)
-            intLOT_JUR_HTIJTANI = SpdComm.GetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SLOT_JUR_HTIJTANI).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SLOT_JUR_HTIJTANI).Retu)
-            intLOT_JUR_LTI = SpdComm.GetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SLOT_JUR_LTI).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SLOT_JUR_LTI).Retu)
-            decTaniJur = SpdComm.GetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SLOT_JUR_TANIJUR).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SLOT_JUR_TANIJUR).Retu)
-            enmTaxProcFl = SpdComm.GetCellValue_Integer(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SLOT_JURKEIFL).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SLOT_JURKEIFL).Retu)
-            enmLOT_LGENNYUFL = SpdComm.GetCellValue_Integer(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SLOT_LGENNYUFL).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SLOT_LGENNYUFL).Retu)
+            intLOT_JUR_HTIJTANI = SpdComm.GetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(fldId.LOT_JUR_HTIJTANI).Dan, m_SpdInfo.Fld(fldId.LOT_JUR_HTIJTANI).Retu)
+            intLOT_JUR_LTI = SpdComm.GetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(fldId.LOT_JUR_LTI).Dan, m_SpdInfo.Fld(fldId.LOT_JUR_LTI).Retu)
+            decTaniJur = SpdComm.GetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(fldId.TANI_JUR).Dan, m_SpdInfo.Fld(fldId.TANI_JUR).Retu)
+            enmTaxProcFl = SpdComm.GetCellValue_Integer(spd1_Main, intDan + m_SpdInfo.Fld(fldId.Kei_JUR_KEI_FL).Dan, m_SpdInfo.Fld(fldId.Kei_JUR_KEI_FL).Retu)
+            enmLOT_LGENNYUFL = SpdComm.GetCellValue_Integer(spd1_Main, intDan + m_SpdInfo.Fld(fldId.LOT_GENNYU_FL).Dan, m_SpdInfo.Fld(fldId.LOT_GENNYU_FL).Retu)
 
             Select Case intType
-                Case SpdENM.SpdMeisaiFld.ROW_NO
+                Case fldId.ROW_NO
                     'NOは空行になることがある
                     blnNew = True
                     ' If the record has neither a line sequence nor an ordered count, it is
@@ -160,14 +160,14 @@ Partial Public Class FRM_D11_001
                     ' this form can run before this method continues.
                     Application.DoEvents()
 
-                Case SpdENM.SpdMeisaiFld.SHIN_DenkuNM
-                    SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SHIN_DenkuFl).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SHIN_DenkuFl).Retu, strTagNew, blnNew)
+                Case fldId.DENKU_RM
+                    SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(fldId.DENKU_CD).Dan, m_SpdInfo.Fld(fldId.DENKU_CD).Retu, strTagNew, blnNew)
                     If blnNew = True Then
-                        SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SHIN_DenkuNM).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SHIN_DenkuNM).Retu, strTextNew, False)
+                        SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(fldId.DENKU_RM).Dan, m_SpdInfo.Fld(fldId.DENKU_RM).Retu, strTextNew, False)
 
                         SpdInput_On_Denku(intDan, True)
                     End If
-                Case SpdENM.SpdMeisaiFld.SHIN_HinCD
+                Case fldId.HIN_CD
                     If strText = "" Then
                         '商品情報クリア
                         m_MeisaiInput_Hin.Initialize()
@@ -195,7 +195,7 @@ Partial Public Class FRM_D11_001
                         End If
                     End If
 
-                    SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SHIN_HinCD).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SHIN_HinCD).Retu, strText, blnNew)
+                    SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(fldId.HIN_CD).Dan, m_SpdInfo.Fld(fldId.HIN_CD).Retu, strText, blnNew)
                     If blnNew = True Then
                         If strText = "" Then
                             SpdInput_On_HinCd_Clear(intDan, True)
@@ -206,7 +206,7 @@ Partial Public Class FRM_D11_001
                         Application.DoEvents()
                     End If
 
-                Case SpdENM.SpdMeisaiFld.SHIN_SoukoCD
+                Case fldId.SOUKO_CD
                     ' The lookup by name in txtEditorStr_Nm happens only while no warehouse code
                     ' is held. Whatever gusrFK02_Souko contains after the call is copied.
                     If m_MeisaiInput_Souko.Soukoinfo.SOUKO_CD.Trim = "" Then
@@ -216,20 +216,20 @@ Partial Public Class FRM_D11_001
                         m_MeisaiInput_Souko.Soukoinfo.SOUKO_CD = gusrFK02_Souko.SOUKO_CD
                         m_MeisaiInput_Souko.Soukoinfo.SOUKO_RM = gusrFK02_Souko.SOUKO_RM
                     End If
-                    SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SHIN_SoukoCD).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SHIN_SoukoCD).Retu, m_MeisaiInput_Souko.Soukoinfo.SOUKO_CD, blnNew)
+                    SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(fldId.SOUKO_CD).Dan, m_SpdInfo.Fld(fldId.SOUKO_CD).Retu, m_MeisaiInput_Souko.Soukoinfo.SOUKO_CD, blnNew)
 
                     If blnNew = True Then
 
-                        SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SHIN_SoukoRM).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SHIN_SoukoRM).Retu, m_MeisaiInput_Souko.Soukoinfo.SOUKO_RM, False)
+                        SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(fldId.SOUKO_RM).Dan, m_SpdInfo.Fld(fldId.SOUKO_RM).Retu, m_MeisaiInput_Souko.Soukoinfo.SOUKO_RM, False)
                         ' The lot branch writes the warehouse from the selected lot, so the lot
                         ' number and lot serial are blanked when the warehouse is changed here.
-                        SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_LOT_NO).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_LOT_NO).Retu, "", False)
-                        SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_LOT_RENBAN).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_LOT_RENBAN).Retu, "", False)
+                        SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(fldId.LOT_NO).Dan, m_SpdInfo.Fld(fldId.LOT_NO).Retu, "", False)
+                        SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(fldId.LOT_RENBAN).Dan, m_SpdInfo.Fld(fldId.LOT_RENBAN).Retu, "", False)
 
                         SpdSetCellState_OneLine(intDan)
                     End If
 
-                Case SpdENM.SpdMeisaiFld.SSU_LOT_NO
+                Case fldId.LOT_NO
                     If strText = "" Then
                         m_MeisaiInput_LotNo.Initialize()
                         ' An empty lot number on a record with no order quantity also clears the
@@ -238,7 +238,7 @@ Partial Public Class FRM_D11_001
 
 
                             SpdInput_On_HinCd_Clear(intDan, True)
-                            SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SHIN_HinCD).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SHIN_HinCD).Retu, "", False)
+                            SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(fldId.HIN_CD).Dan, m_SpdInfo.Fld(fldId.HIN_CD).Retu, "", False)
                         End If
                     ElseIf strText = m_MeisaiInput_LotNo.LOT_NO Then
                         '寸法合計０の初期データであれば、品番は再設定
@@ -250,7 +250,7 @@ Partial Public Class FRM_D11_001
                                 '取得した商品情報を格納
                                 m_MeisaiInput_Hin = gusrFK02_Hin
                                 'サンプルの品番をセット
-                                SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SHIN_HinCD).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SHIN_HinCD).Retu, m_MeisaiInput_Hin.HIN_CD, False)
+                                SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(fldId.HIN_CD).Dan, m_SpdInfo.Fld(fldId.HIN_CD).Retu, m_MeisaiInput_Hin.HIN_CD, False)
 
                                 SpdInput_On_HinCd_Input(intDan, m_MeisaiInput_Hin, True)
 
@@ -258,15 +258,15 @@ Partial Public Class FRM_D11_001
                                 ' unit-quantity and cost steps below use the row as it stands
                                 ' after the lot's product was applied, not the values read before
                                 ' the edit.
-                                strJGSECD = SpdComm.GetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_GtankakbnName).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_GtankakbnName).Retu)
-                                intLOT_JUR_HTIJTANI = SpdComm.GetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SLOT_JUR_HTIJTANI).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SLOT_JUR_HTIJTANI).Retu)
-                                intLOT_JUR_LTI = SpdComm.GetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SLOT_JUR_LTI).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SLOT_JUR_LTI).Retu)
-                                decTaniJur = SpdComm.GetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SLOT_JUR_TANIJUR).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SLOT_JUR_TANIJUR).Retu)
-                                enmTaxProcFl = SpdComm.GetCellValue_Integer(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SLOT_JURKEIFL).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SLOT_JURKEIFL).Retu)
-                                enmLOT_LGENNYUFL = SpdComm.GetCellValue_Integer(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SLOT_LGENNYUFL).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SLOT_LGENNYUFL).Retu)
+                                strJGSECD = SpdComm.GetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(fldId.G_TANKA_KBN).Dan, m_SpdInfo.Fld(fldId.G_TANKA_KBN).Retu)
+                                intLOT_JUR_HTIJTANI = SpdComm.GetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(fldId.LOT_JUR_HTIJTANI).Dan, m_SpdInfo.Fld(fldId.LOT_JUR_HTIJTANI).Retu)
+                                intLOT_JUR_LTI = SpdComm.GetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(fldId.LOT_JUR_LTI).Dan, m_SpdInfo.Fld(fldId.LOT_JUR_LTI).Retu)
+                                decTaniJur = SpdComm.GetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(fldId.TANI_JUR).Dan, m_SpdInfo.Fld(fldId.TANI_JUR).Retu)
+                                enmTaxProcFl = SpdComm.GetCellValue_Integer(spd1_Main, intDan + m_SpdInfo.Fld(fldId.Kei_JUR_KEI_FL).Dan, m_SpdInfo.Fld(fldId.Kei_JUR_KEI_FL).Retu)
+                                enmLOT_LGENNYUFL = SpdComm.GetCellValue_Integer(spd1_Main, intDan + m_SpdInfo.Fld(fldId.LOT_GENNYU_FL).Dan, m_SpdInfo.Fld(fldId.LOT_GENNYU_FL).Retu)
                             Else
                                 m_MeisaiInput_Hin.Initialize()
-                                SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SHIN_HinCD).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SHIN_HinCD).Retu, "", False)
+                                SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(fldId.HIN_CD).Dan, m_SpdInfo.Fld(fldId.HIN_CD).Retu, "", False)
                                 SpdInput_On_HinCd_Clear(intDan, True)
                             End If
                         End If
@@ -294,20 +294,20 @@ Partial Public Class FRM_D11_001
                                     '取得した商品情報を格納
                                     m_MeisaiInput_Hin = gusrFK02_Hin
                                     'サンプルの品番をセット
-                                    SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SHIN_HinCD).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SHIN_HinCD).Retu, m_MeisaiInput_Hin.HIN_CD, False)
+                                    SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(fldId.HIN_CD).Dan, m_SpdInfo.Fld(fldId.HIN_CD).Retu, m_MeisaiInput_Hin.HIN_CD, False)
 
                                     SpdInput_On_HinCd_Input(intDan, m_MeisaiInput_Hin, True)
 
-                                    strJGSECD = SpdComm.GetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_GtankakbnName).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_GtankakbnName).Retu)
-                                    intLOT_JUR_HTIJTANI = SpdComm.GetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SLOT_JUR_HTIJTANI).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SLOT_JUR_HTIJTANI).Retu)
-                                    intLOT_JUR_LTI = SpdComm.GetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SLOT_JUR_LTI).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SLOT_JUR_LTI).Retu)
-                                    decTaniJur = SpdComm.GetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SLOT_JUR_TANIJUR).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SLOT_JUR_TANIJUR).Retu)
-                                    enmTaxProcFl = SpdComm.GetCellValue_Integer(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SLOT_JURKEIFL).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SLOT_JURKEIFL).Retu)
-                                    enmLOT_LGENNYUFL = SpdComm.GetCellValue_Integer(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SLOT_LGENNYUFL).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SLOT_LGENNYUFL).Retu)
+                                    strJGSECD = SpdComm.GetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(fldId.G_TANKA_KBN).Dan, m_SpdInfo.Fld(fldId.G_TANKA_KBN).Retu)
+                                    intLOT_JUR_HTIJTANI = SpdComm.GetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(fldId.LOT_JUR_HTIJTANI).Dan, m_SpdInfo.Fld(fldId.LOT_JUR_HTIJTANI).Retu)
+                                    intLOT_JUR_LTI = SpdComm.GetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(fldId.LOT_JUR_LTI).Dan, m_SpdInfo.Fld(fldId.LOT_JUR_LTI).Retu)
+                                    decTaniJur = SpdComm.GetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(fldId.TANI_JUR).Dan, m_SpdInfo.Fld(fldId.TANI_JUR).Retu)
+                                    enmTaxProcFl = SpdComm.GetCellValue_Integer(spd1_Main, intDan + m_SpdInfo.Fld(fldId.Kei_JUR_KEI_FL).Dan, m_SpdInfo.Fld(fldId.Kei_JUR_KEI_FL).Retu)
+                                    enmLOT_LGENNYUFL = SpdComm.GetCellValue_Integer(spd1_Main, intDan + m_SpdInfo.Fld(fldId.LOT_GENNYU_FL).Dan, m_SpdInfo.Fld(fldId.LOT_GENNYU_FL).Retu)
                                 Else
                                     m_MeisaiInput_Hin.Initialize()
 
-                                    SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SHIN_HinCD).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SHIN_HinCD).Retu, "", False)
+                                    SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(fldId.HIN_CD).Dan, m_SpdInfo.Fld(fldId.HIN_CD).Retu, "", False)
 
                                     SpdInput_On_HinCd_Clear(intDan, True)
                                 End If
@@ -324,7 +324,7 @@ Partial Public Class FRM_D11_001
                             strText = ""
                             If intLOT_JyutyuSuryo = 0 Then    '入力完了データ（最終行になった）
                                 m_MeisaiInput_Hin.Initialize()
-                                SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SHIN_HinCD).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SHIN_HinCD).Retu, "", False)
+                                SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(fldId.HIN_CD).Dan, m_SpdInfo.Fld(fldId.HIN_CD).Retu, "", False)
 
                                 SpdInput_On_HinCd_Clear(intDan, True)
                             End If
@@ -334,12 +334,12 @@ Partial Public Class FRM_D11_001
                     Dim decLOT_SUR_GENTANKA As Decimal
                     Dim decLOT_JUR_GENTANKA As Decimal
                     Dim blnCell As Boolean = False
-                    SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_LOT_NO).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_LOT_NO).Retu, strText, False)
+                    SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(fldId.LOT_NO).Dan, m_SpdInfo.Fld(fldId.LOT_NO).Retu, strText, False)
 
                     'LOT連番　なければ
                     If m_MeisaiInput_LotNo.LOT_RENBAN = 0 Then
                         'LOT連番から履歴がない場合はクリア
-                        SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_LOT_RENBAN).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_LOT_RENBAN).Retu, "", blnNew)
+                        SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(fldId.LOT_RENBAN).Dan, m_SpdInfo.Fld(fldId.LOT_RENBAN).Retu, "", blnNew)
                     Else
 
                         ' The dimension check applies only when the record already has an order
@@ -353,7 +353,7 @@ Partial Public Class FRM_D11_001
                             m_MeisaiInput_LotNo.SUNPOU_3 <> decLSUNPOU_3 OrElse m_MeisaiInput_LotNo.SUNPOU_4 <> decLSUNPOU_4 Then
                                 typMsg = "受注寸法と違う寸法のLOTは指定できません"
                                 m_MeisaiInput_LotNo.Initialize()
-                                SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_LOT_NO).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_LOT_NO).Retu, "", blnNew)
+                                SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(fldId.LOT_NO).Dan, m_SpdInfo.Fld(fldId.LOT_NO).Retu, "", blnNew)
                                 m_curEditor.Text = ""
                                 Exit Sub
                             End If
@@ -364,7 +364,7 @@ Partial Public Class FRM_D11_001
                         ' Everything from here on copies the lot into the row: serial,
                         ' tax-adjusted costs, dimensions, warehouse, unit quantity and
                         ' specification.
-                        SpdComm.SetCellValue_Integer(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_LOT_RENBAN).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_LOT_RENBAN).Retu, m_MeisaiInput_LotNo.LOT_RENBAN, blnNew)
+                        SpdComm.SetCellValue_Integer(spd1_Main, intDan + m_SpdInfo.Fld(fldId.LOT_RENBAN).Dan, m_SpdInfo.Fld(fldId.LOT_RENBAN).Retu, m_MeisaiInput_LotNo.LOT_RENBAN, blnNew)
 
                         decLOT_SUR_GENTANKA = m_MeisaiInput_LotNo.LOT_SUR_GENTANKA
                         decLOT_JUR_GENTANKA = m_MeisaiInput_LotNo.LOT_JUR_GENTANKA
@@ -372,7 +372,7 @@ Partial Public Class FRM_D11_001
                         '消費税の場合は消費税も計上
                         If m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.DenUti Then
                             Dim intShouZeiRate As Integer
-                            intShouZeiRate = SpdComm.GetCellValue_Integer(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SRIT_ZeiRitu).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SRIT_ZeiRitu).Retu)
+                            intShouZeiRate = SpdComm.GetCellValue_Integer(spd1_Main, intDan + m_SpdInfo.Fld(fldId.ZEIRIT).Dan, m_SpdInfo.Fld(fldId.ZEIRIT).Retu)
                             ' The rate is a whole-number percentage. With a cost of 1,000 and a
                             ' rate of 10 the result is 1,000 × 1.1 = 1,100. VB's / on Integers
                             ' gives a Double, so the product passes through Double before it is
@@ -383,13 +383,13 @@ Partial Public Class FRM_D11_001
 
 
                         '寸法設定　ロット設定では単位寸法の寸法は入れてはいけない。
-                        SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_SUNPOU_1).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_SUNPOU_1).Retu, m_MeisaiInput_LotNo.SUNPOU_1, True)
-                        SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_SUNPOU_2).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_SUNPOU_2).Retu, m_MeisaiInput_LotNo.SUNPOU_2, True)
-                        SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_SUNPOU_3).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_SUNPOU_3).Retu, m_MeisaiInput_LotNo.SUNPOU_3, True)
-                        SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_SUNPOU_4).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_SUNPOU_4).Retu, m_MeisaiInput_LotNo.SUNPOU_4, True)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(fldId.SUNPOU_1).Dan, m_SpdInfo.Fld(fldId.SUNPOU_1).Retu, m_MeisaiInput_LotNo.SUNPOU_1, True)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(fldId.SUNPOU_2).Dan, m_SpdInfo.Fld(fldId.SUNPOU_2).Retu, m_MeisaiInput_LotNo.SUNPOU_2, True)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(fldId.SUNPOU_3).Dan, m_SpdInfo.Fld(fldId.SUNPOU_3).Retu, m_MeisaiInput_LotNo.SUNPOU_3, True)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(fldId.SUNPOU_4).Dan, m_SpdInfo.Fld(fldId.SUNPOU_4).Retu, m_MeisaiInput_LotNo.SUNPOU_4, True)
 
-                        SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SHIN_SoukoCD).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SHIN_SoukoCD).Retu, m_MeisaiInput_LotNo.SOUKO_CD, True)
-                        SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SHIN_SoukoRM).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SHIN_SoukoRM).Retu, m_MeisaiInput_LotNo.SOUKO_RM, True)
+                        SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(fldId.SOUKO_CD).Dan, m_SpdInfo.Fld(fldId.SOUKO_CD).Retu, m_MeisaiInput_LotNo.SOUKO_CD, True)
+                        SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(fldId.SOUKO_RM).Dan, m_SpdInfo.Fld(fldId.SOUKO_RM).Retu, m_MeisaiInput_LotNo.SOUKO_RM, True)
 
                         ' Dimension follow-up runs only for a record without an order quantity.
                         ' Otherwise the check above has already required the dimensions to match.
@@ -405,8 +405,8 @@ Partial Public Class FRM_D11_001
                         AutoCalc_TaniJur(m_MeisaiInput_LotNo.SUNPOU_1, m_MeisaiInput_LotNo.SUNPOU_2, m_MeisaiInput_LotNo.SUNPOU_3, m_MeisaiInput_LotNo.SUNPOU_4, _
                         intLOT_JUR_HTIJTANI, intLOT_JUR_LTI, m_MeisaiInput_LotNo.LOT_RENBAN, enmTaxProcFl, enmLOT_LGENNYUFL, decTaniJur)
 
-                        SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SLOT_JUR_TANIJUR).Dan, _
-                                    m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SLOT_JUR_TANIJUR).Retu, decTaniJur, True)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(fldId.TANI_JUR).Dan, _
+                                    m_SpdInfo.Fld(fldId.TANI_JUR).Retu, decTaniJur, True)
 
                         SpdInput_On_TaniJur(intDan, True)                                                                                                                                                          'セル色再設定
 
@@ -418,73 +418,73 @@ Partial Public Class FRM_D11_001
                         Else
                             decLsuryo = decLOT_JUR_GENTANKA
                         End If
-                        SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_Tanka_G).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_Tanka_G).Retu, decLsuryo, blnCell)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(fldId.GENTANKA).Dan, m_SpdInfo.Fld(fldId.GENTANKA).Retu, decLsuryo, blnCell)
                         If blnCell Then
                             SpdInput_On_GenTanka(intDan, True)                                                                                                                                              'セル色再設定
                         End If
-                        SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SS_KIKAKU).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SS_KIKAKU).Retu, m_MeisaiInput_LotNo.KIKAKU, True)
+                        SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(fldId.KIKAKU).Dan, m_SpdInfo.Fld(fldId.KIKAKU).Retu, m_MeisaiInput_LotNo.KIKAKU, True)
 
                     End If
 
-                Case SpdENM.SpdMeisaiFld.SSU_Insu_Tanka
-                    SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_Insu_Tanka).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_Insu_Tanka).Retu, decData, blnNew)
+                Case fldId.INSU
+                    SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(fldId.INSU).Dan, m_SpdInfo.Fld(fldId.INSU).Retu, decData, blnNew)
 
                     If blnNew = True Then
                         SpdInput_On_Insu(intDan, True)                                                                            '通常の入力処理
                     End If
 
 
-                Case SpdENM.SpdMeisaiFld.SSUB_ROSU
+                Case fldId.ROSU
                     strText = Com06_StrCut(strText, 4, "L", False).Trim
-                    SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSUB_ROSU).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSUB_ROSU).Retu, strText, blnNew)
+                    SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(fldId.ROSU).Dan, m_SpdInfo.Fld(fldId.ROSU).Retu, strText, blnNew)
 
-                Case SpdENM.SpdMeisaiFld.SSU_JURyo_G
-                    SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_JURyo_G).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_JURyo_G).Retu, decData, blnNew)
+                Case fldId.JUR
+                    SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(fldId.JUR).Dan, m_SpdInfo.Fld(fldId.JUR).Retu, decData, blnNew)
 
                     If blnNew = True Then
                         SpdInput_On_Jur(intDan, True)                                                                             '通常の入力処理
                     End If
 
-                Case SpdENM.SpdMeisaiFld.SSU_Honsu
-                    SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_Honsu).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_Honsu).Retu, decData, blnNew)
+                Case fldId.SUR
+                    SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(fldId.SUR).Dan, m_SpdInfo.Fld(fldId.SUR).Retu, decData, blnNew)
 
-                Case SpdENM.SpdMeisaiFld.SSU_GtankakbnName
-                    SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_GtankakbnName).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_GtankakbnName).Retu, strText, blnNew)
+                Case fldId.G_TANKA_KBN
+                    SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(fldId.G_TANKA_KBN).Dan, m_SpdInfo.Fld(fldId.G_TANKA_KBN).Retu, strText, blnNew)
 
                     If blnNew = True Then
                         SpdInput_On_GTankaKbn(intDan, True)                                                                       '通常の入力処理
                     End If
 
-                Case SpdENM.SpdMeisaiFld.SSU_Tanka_G
-                    SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_Tanka_G).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_Tanka_G).Retu, decData, blnNew)
+                Case fldId.GENTANKA
+                    SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(fldId.GENTANKA).Dan, m_SpdInfo.Fld(fldId.GENTANKA).Retu, decData, blnNew)
 
                     If blnNew = True Then
                         SpdInput_On_GenTanka(intDan, True)                                                                        '通常の入力処理
                     End If
 
-                Case SpdENM.SpdMeisaiFld.SSU_Genka_Y
-                    SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_Genka_Y).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_Genka_Y).Retu, decData, blnNew)
+                Case fldId.GENKA
+                    SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(fldId.GENKA).Dan, m_SpdInfo.Fld(fldId.GENKA).Retu, decData, blnNew)
 
                     If blnNew = True Then
                         SpdInput_On_Genka(intDan, True)                                                                           '通常の入力処理
                     End If
 
-                Case SpdENM.SpdMeisaiFld.SSU_STankakbnName
-                    SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_STankakbnName).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_STankakbnName).Retu, strText, blnNew)
+                Case fldId.TANKA_KBN
+                    SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(fldId.TANKA_KBN).Dan, m_SpdInfo.Fld(fldId.TANKA_KBN).Retu, strText, blnNew)
 
                     If blnNew = True Then
                         SpdInput_On_TankaKbn(intDan, True, True)
                     End If
 
-                Case SpdENM.SpdMeisaiFld.SSU_Tanka_S
-                    SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_Tanka_S).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_Tanka_S).Retu, decData, blnNew)
+                Case fldId.TANKA
+                    SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(fldId.TANKA).Dan, m_SpdInfo.Fld(fldId.TANKA).Retu, decData, blnNew)
 
                     If blnNew = True Then
                         SpdInput_On_Tanka(intDan, True)
                     End If
 
-                Case SpdENM.SpdMeisaiFld.SSU_Kingaku
-                    SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_Kingaku).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_Kingaku).Retu, decData, blnNew)
+                Case fldId.KIN
+                    SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(fldId.KIN).Dan, m_SpdInfo.Fld(fldId.KIN).Retu, decData, blnNew)
 
                     If blnNew = True Then
                         '自動金額計算の時は、金額はカレンダー金額から計算しているので編集不可
@@ -497,7 +497,7 @@ Partial Public Class FRM_D11_001
                             ' SpdInput_On_Kin is not called on this path.
                             While intRow <= spd1_Main.RowCount - m_SpdInfo.DanSuu
                                 Dim decKin As Decimal = 0D
-                                With m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_Kingaku)
+                                With m_SpdInfo.Fld(fldId.KIN)
                                     If SpdComm.GetCellState_Editable(spd1_Main, intRow + .Dan, .Retu) = True Then
                                         decKin = SpdComm.GetCellValue_Decimal(spd1_Main, intRow + .Dan, .Retu)
                                         decGokeiKin += decKin
@@ -512,7 +512,7 @@ Partial Public Class FRM_D11_001
                         End If
                     End If
 
-                Case SpdENM.SpdMeisaiFld.SSU_SirskRnm
+                Case fldId.SIRSK_RM
                     If strText = "" Then
                         m_MeisaiInput_Sirsk.Initialize()
 
@@ -540,54 +540,54 @@ Partial Public Class FRM_D11_001
                     ' The editor text is compared against and looked up as a supplier code. The
                     ' code goes to the SirskCD cell, and the short name is written to this cell
                     ' only when blnNew is set.
-                    SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_SirskCD).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_SirskCD).Retu, m_MeisaiInput_Sirsk.SIRSK_CD, blnNew)
+                    SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(fldId.SIRSK_CD).Dan, m_SpdInfo.Fld(fldId.SIRSK_CD).Retu, m_MeisaiInput_Sirsk.SIRSK_CD, blnNew)
 
                     If blnNew Then
-                        SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_SirskRnm).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_SirskRnm).Retu, m_MeisaiInput_Sirsk.SIRSK_RM, False)
+                        SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(fldId.SIRSK_RM).Dan, m_SpdInfo.Fld(fldId.SIRSK_RM).Retu, m_MeisaiInput_Sirsk.SIRSK_RM, False)
                     End If
 
                     '品種マスター
-                Case SpdENM.SpdMeisaiFld.SHIN_HINSYU_RM
+                Case fldId.HIN_SYU_RM
                     ' m_Hinsyu is indexed by the combo's SelectedIndex, so the combo items must be
                     ' in the same order as m_Hinsyu. intNew stays 0 when the combo is not a
                     ' DropDownList.
-                    SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SHIN_HINSYU_CD).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SHIN_HINSYU_CD).Retu, m_Hinsyu(intNew).HIN_SYU_CD, blnNew)
+                    SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(fldId.HIN_SYU_CD).Dan, m_SpdInfo.Fld(fldId.HIN_SYU_CD).Retu, m_Hinsyu(intNew).HIN_SYU_CD, blnNew)
 
                     If blnNew Then
-                        SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SHIN_HINSYU_RM).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SHIN_HINSYU_RM).Retu, m_Hinsyu(intNew).HIN_SYU_RM, False)
-                        SpdComm.SetCellValue_Integer(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SHIN_HINSYU_BNR).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SHIN_HINSYU_BNR).Retu, m_Hinsyu(intNew).HIN_SYU_BNR, False)
+                        SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(fldId.HIN_SYU_RM).Dan, m_SpdInfo.Fld(fldId.HIN_SYU_RM).Retu, m_Hinsyu(intNew).HIN_SYU_RM, False)
+                        SpdComm.SetCellValue_Integer(spd1_Main, intDan + m_SpdInfo.Fld(fldId.HIN_SYU_BNR).Dan, m_SpdInfo.Fld(fldId.HIN_SYU_BNR).Retu, m_Hinsyu(intNew).HIN_SYU_BNR, False)
                     End If
 
-                Case SpdENM.SpdMeisaiFld.SJ_NO
-                    SpdComm.SetCellValue_Integer(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SJ_NO).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SJ_NO).Retu, strText, blnNew)
+                Case fldId.JYU_NO
+                    SpdComm.SetCellValue_Integer(spd1_Main, intDan + m_SpdInfo.Fld(fldId.JYU_NO).Dan, m_SpdInfo.Fld(fldId.JYU_NO).Retu, strText, blnNew)
 
                     If blnNew = True Then
                         SpdInput_On_CutKbn(intDan, True, True)
                     End If
 
-                Case SpdENM.SpdMeisaiFld.SSU_SUNPOU_1
-                    SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_SUNPOU_1).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_SUNPOU_1).Retu, decData, blnNew)
+                Case fldId.SUNPOU_1
+                    SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(fldId.SUNPOU_1).Dan, m_SpdInfo.Fld(fldId.SUNPOU_1).Retu, decData, blnNew)
 
                     If blnNew = True Then
                         SpdInput_On_Sunpou(intDan, True, False, True)
                     End If
 
-                Case SpdENM.SpdMeisaiFld.SSU_SUNPOU_2
-                    SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_SUNPOU_2).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_SUNPOU_2).Retu, decData, blnNew)
+                Case fldId.SUNPOU_2
+                    SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(fldId.SUNPOU_2).Dan, m_SpdInfo.Fld(fldId.SUNPOU_2).Retu, decData, blnNew)
 
                     If blnNew = True Then
                         SpdInput_On_Sunpou(intDan, True, False, True)
                     End If
 
-                Case SpdENM.SpdMeisaiFld.SSU_SUNPOU_3
-                    SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_SUNPOU_3).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_SUNPOU_3).Retu, decData, blnNew)
+                Case fldId.SUNPOU_3
+                    SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(fldId.SUNPOU_3).Dan, m_SpdInfo.Fld(fldId.SUNPOU_3).Retu, decData, blnNew)
 
                     If blnNew = True Then
                         SpdInput_On_Sunpou(intDan, True, False, True)
                     End If
 
-                Case SpdENM.SpdMeisaiFld.SSU_SUNPOU_4
-                    SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_SUNPOU_4).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_SUNPOU_4).Retu, decData, blnNew)
+                Case fldId.SUNPOU_4
+                    SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(fldId.SUNPOU_4).Dan, m_SpdInfo.Fld(fldId.SUNPOU_4).Retu, decData, blnNew)
 
                     If blnNew = True Then
                         ' Only the fourth dimension passes True as the third argument of
@@ -595,45 +595,45 @@ Partial Public Class FRM_D11_001
                         SpdInput_On_Sunpou(intDan, True, True, True)
                     End If
 
-                Case SpdENM.SpdMeisaiFld.SSU_SUNPOU_1_SUB1
-                    SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_SUNPOU_1_SUB1).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_SUNPOU_1_SUB1).Retu, decData, blnNew)
+                Case fldId.KOUSA_1_P
+                    SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(fldId.KOUSA_1_P).Dan, m_SpdInfo.Fld(fldId.KOUSA_1_P).Retu, decData, blnNew)
 
-                Case SpdENM.SpdMeisaiFld.SSU_SUNPOU_1_SUB2
-                    SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_SUNPOU_1_SUB2).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_SUNPOU_1_SUB2).Retu, decData, blnNew)
+                Case fldId.KOUSA_1_N
+                    SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(fldId.KOUSA_1_N).Dan, m_SpdInfo.Fld(fldId.KOUSA_1_N).Retu, decData, blnNew)
 
-                Case SpdENM.SpdMeisaiFld.SSU_SUNPOU_2_SUB1
-                    SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_SUNPOU_2_SUB1).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_SUNPOU_2_SUB1).Retu, decData, blnNew)
+                Case fldId.KOUSA_2_P
+                    SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(fldId.KOUSA_2_P).Dan, m_SpdInfo.Fld(fldId.KOUSA_2_P).Retu, decData, blnNew)
 
-                Case SpdENM.SpdMeisaiFld.SSU_SUNPOU_2_SUB2
-                    SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_SUNPOU_2_SUB2).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_SUNPOU_2_SUB2).Retu, decData, blnNew)
+                Case fldId.KOUSA_2_N
+                    SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(fldId.KOUSA_2_N).Dan, m_SpdInfo.Fld(fldId.KOUSA_2_N).Retu, decData, blnNew)
 
-                Case SpdENM.SpdMeisaiFld.SSU_SUNPOU_3_SUB1
-                    SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_SUNPOU_3_SUB1).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_SUNPOU_3_SUB1).Retu, decData, blnNew)
+                Case fldId.KOUSA_3_P
+                    SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(fldId.KOUSA_3_P).Dan, m_SpdInfo.Fld(fldId.KOUSA_3_P).Retu, decData, blnNew)
 
-                Case SpdENM.SpdMeisaiFld.SSU_SUNPOU_3_SUB2
-                    SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_SUNPOU_3_SUB2).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_SUNPOU_3_SUB2).Retu, decData, blnNew)
+                Case fldId.KOUSA_3_N
+                    SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(fldId.KOUSA_3_N).Dan, m_SpdInfo.Fld(fldId.KOUSA_3_N).Retu, decData, blnNew)
 
-                Case SpdENM.SpdMeisaiFld.SSU_SUNPOU_4_SUB1
-                    SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_SUNPOU_4_SUB1).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_SUNPOU_4_SUB1).Retu, decData, blnNew)
+                Case fldId.KOUSA_4_P
+                    SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(fldId.KOUSA_4_P).Dan, m_SpdInfo.Fld(fldId.KOUSA_4_P).Retu, decData, blnNew)
 
-                Case SpdENM.SpdMeisaiFld.SSU_SUNPOU_4_SUB2
-                    SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_SUNPOU_4_SUB2).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SSU_SUNPOU_4_SUB2).Retu, decData, blnNew)
+                Case fldId.KOUSA_4_N
+                    SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(fldId.KOUSA_4_N).Dan, m_SpdInfo.Fld(fldId.KOUSA_4_N).Retu, decData, blnNew)
 
-                Case SpdENM.SpdMeisaiFld.SLOT_JUR_TANIJUR
-                    SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SLOT_JUR_TANIJUR).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SLOT_JUR_TANIJUR).Retu, decData, blnNew)
+                Case fldId.TANI_JUR
+                    SpdComm.SetCellValue_Decimal(spd1_Main, intDan + m_SpdInfo.Fld(fldId.TANI_JUR).Dan, m_SpdInfo.Fld(fldId.TANI_JUR).Retu, decData, blnNew)
 
                     If blnNew = True Then
                         SpdInput_On_TaniJur(intDan, True)
                     End If
 
                 ' These free-text fields share one case and are addressed by intType directly.
-                Case SpdENM.SpdMeisaiFld.SS_KIKAKU, SpdENM.SpdMeisaiFld.SS_BIKOU1, SpdENM.SpdMeisaiFld.SSU_BIKOU
+                Case fldId.KIKAKU, fldId.BIKOU, fldId.BIKOU
                     SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(intType).Dan, m_SpdInfo.Fld(intType).Retu, strText, blnNew)
 
-                Case SpdENM.SpdMeisaiFld.SHIN_KazeiNM
-                    SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SHIN_KazeiFl).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SHIN_KazeiFl).Retu, strTagNew, blnNew)
+                Case fldId.KAZEI_RM
+                    SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(fldId.KAZEI_CD).Dan, m_SpdInfo.Fld(fldId.KAZEI_CD).Retu, strTagNew, blnNew)
                     If blnNew = True Then
-                        SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SHIN_KazeiNM).Dan, m_SpdInfo.Fld(SpdENM.SpdMeisaiFld.SHIN_KazeiNM).Retu, strTextNew, False)
+                        SpdComm.SetCellValue_String(spd1_Main, intDan + m_SpdInfo.Fld(fldId.KAZEI_RM).Dan, m_SpdInfo.Fld(fldId.KAZEI_RM).Retu, strTextNew, False)
 
                         SpdInput_On_Kazei(intDan, True)
                     End If

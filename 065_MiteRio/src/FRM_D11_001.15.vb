@@ -28,7 +28,7 @@ Partial Public Class FRM_D11_001
                                                ByVal PI_JogaiFirstRow As Integer) As Integer
 
         ' -255 is what the caller gets if an exception is caught below, because the Catch never
-        ' sets a return value. So the results are CMN_NORMAL when found, 15 when not found, and
+        ' sets a return value. So the results are C_NORMAL when found, 15 when not found, and
         ' -255 on error.
         SearchJMeiSeq_In_SpdRows = -255
 
@@ -54,11 +54,11 @@ Partial Public Class FRM_D11_001
                     If i <> PI_JogaiFirstRow Then
                         ' Each key field is read at its own row offset (Dan) inside the detail and
                         ' its own column (Retu), so this depends on the layout in m_SpdInfo.
-                        iDataNo = SpdComm.GetCellValue_Integer(spd1_Main, i + .Fld(MC_COL_JDATANO).Dan, .Fld(MC_COL_JDATANO).Retu)
-                        iMeiSeq = SpdComm.GetCellValue_Integer(spd1_Main, i + .Fld(MC_COL_JMEISEQ).Dan, .Fld(MC_COL_JMEISEQ).Retu)
+                        iDataNo = SpdComm.GetCellValue_Integer(spd1_Main, i + .Fld(fldId.JDATA_NO).Dan, .Fld(fldId.JDATA_NO).Retu)
+                        iMeiSeq = SpdComm.GetCellValue_Integer(spd1_Main, i + .Fld(fldId.JMEI_SEQ).Dan, .Fld(fldId.JMEI_SEQ).Retu)
                         ' A match needs both the data number and the detail sequence.
                         If iDataNo = PI_JDataNo And iMeiSeq = PI_JMeiSeq Then
-                            Return CMN_NORMAL
+                            Return C_NORMAL
                         End If
                     End If
                 Next
@@ -144,7 +144,7 @@ Partial Public Class FRM_D11_001
                 End If
 
                 Select Case iColIdx
-                    Case CC_DENKU
+                    Case fldId.DENKU_RM
                         Select Case e.KeyCode
                             Case Keys.Up, Keys.Down
                                 'ドロップダウン中の上下キーは行わない
@@ -351,7 +351,7 @@ Partial Public Class FRM_D11_001
                         ' This call runs for the current row before the menu's Enabled flag is
                         ' read. A non-normal result leaves its message in sErrMsg for Finally to
                         ' show.
-                        If ChangeMenuEnabled(m_curRow, sErrMsg) <> CMN_NORMAL Then
+                        If ChangeMenuEnabled(m_curRow, sErrMsg) <> C_NORMAL Then
                             Exit Try
                         End If
 
@@ -370,7 +370,7 @@ Partial Public Class FRM_D11_001
 
                         e.Handled = True
 
-                        If ChangeMenuEnabled(m_curRow, sErrMsg) <> CMN_NORMAL Then
+                        If ChangeMenuEnabled(m_curRow, sErrMsg) <> C_NORMAL Then
                             Exit Try
                         End If
 
@@ -387,7 +387,7 @@ Partial Public Class FRM_D11_001
 
                         e.Handled = True
 
-                        If ChangeMenuEnabled(m_curRow, sErrMsg) <> CMN_NORMAL Then
+                        If ChangeMenuEnabled(m_curRow, sErrMsg) <> C_NORMAL Then
                             Exit Try
                         End If
 
@@ -404,7 +404,7 @@ Partial Public Class FRM_D11_001
 
                         e.Handled = True
 
-                        If ChangeMenuEnabled(m_curRow, sErrMsg) <> CMN_NORMAL Then
+                        If ChangeMenuEnabled(m_curRow, sErrMsg) <> C_NORMAL Then
                             Exit Try
                         End If
 
@@ -596,106 +596,106 @@ Partial Public Class FRM_D11_001
         Call GetSpdFldIdx(m_SpdInfo, PI_Row, PI_Col, iFldIdx, 0)
         Select Case iFldIdx
             '明細項目-------------------------------------------------------------------------
-            Case MC_COL_DEL_CHK
+            Case fldId.DelChk
                 lblSetumei.Text = "【行削除】この行を削除する場合はチェックをつけて下さい"
 
-            Case MC_COL_JyuNo
+            Case fldId.JYU_NO
                 lblSetumei.Text = "【(明細)受注No＆受注行No】明細ごとに異なる受注伝票からのリレー入力を行う場合に入力します。F4(space)=受注明細検索画面"
 
-            Case MC_COL_DenKu
+            Case fldId.DENKU_RM
                 lblSetumei.Text = "【伝区】リストから選択して下さい"
 
-            Case MC_COL_SyoCd
+            Case fldId.HIN_CD
                 lblSetumei.Text = "【商品コード】摘要以外の伝区で必須入力です。入力することで他の項目を入力できるようになります"
 
-            Case MC_COL_HinNm
+            Case fldId.HIN_NM1
                 lblSetumei.Text = "【品名】商品コード入力時にマスタの品名１が自動設定されます"
 
-            Case MC_COL_Mk1, MC_COL_Mk2, MC_COL_Mk3
+            Case fldId.SUNPOU_1, fldId.SUNPOU_2, fldId.SUNPOU_3
                 lblSetumei.Text = "【寸法】寸法を入力します"
 
-            Case MC_COL_Kk1, MC_COL_Kk2, MC_COL_Kk3, _
-                 MC_COL_Kk4, MC_COL_Kk5, MC_COL_Kk6, _
-                 MC_COL_Kk7, MC_COL_Kk8
+            Case fldId.KOUSA_1_P, fldId.KOUSA_1_N, fldId.KOUSA_2_P, _
+                 fldId.KOUSA_2_N, fldId.KOUSA_3_P, fldId.KOUSA_3_N, _
+                 fldId.KOUSA_4_P, fldId.KOUSA_4_N
                 lblSetumei.Text = "【公差】公差を入力します"
 
-            Case MC_COL_NAGA
+            Case fldId.SUNPOU_4
                 lblSetumei.Text = "【長さ】長さを入力します"
 
-            Case MC_COL_KikNm
+            Case fldId.KIKAKU
                 ' The help text uses the same title held in FK01.gstrKIKAKU_TITLE, so it follows
                 ' that title.
                 lblSetumei.Text = "【" & FK01.gstrKIKAKU_TITLE & "】商品コード入力時にマスタの" & FK01.gstrKIKAKU_TITLE & "が自動設定されます"
 
-            Case MC_COL_SOUKO
+            Case fldId.SOUKO_CD
                 ' When warehouse use is not allowed, the label stays empty from the clear above.
                 If gunyUSE_SOUKO = genmKyokaKbn.Ari Then
                     lblSetumei.Text = "【倉庫】商品ｺｰﾄﾞ入力時に担当者が所属する事業所の倉庫が自動設定されます。F1=倉庫別在庫一覧、F4、Space=倉庫参照"
                 End If
 
-            Case MC_COL_LOTNO
+            Case fldId.LOT_NO
                 lblSetumei.Text = "【LOTNo】ロット管理商品の場合に入力します。F4(Space)=ﾛｯﾄ別在庫一覧、F3=在庫数量0以下の過去履歴用ﾛｯﾄ別在庫一覧表を表示します。"
-            Case MC_COL_LOTSEQ
+            Case fldId.LOT_RENBAN
                 lblSetumei.Text = "【LOT連番】LOTNo入力時に自動表示されます"
 
-            Case MC_COL_IRISU
+            Case fldId.INSU
                 lblSetumei.Text = "【員数】入力すると原価および金額が自動的に再計算されます。在庫数量の増減に関与します"
 
-            Case MC_COL_IRITANI
+            Case fldId.SUR_TANI_NM
                 lblSetumei.Text = "【員数単位】商品コード入力時にマスタの単位が自動設定されます"
 
-            Case MC_COL_JYURYO
+            Case fldId.JUR
                 lblSetumei.Text = "【重量】在庫重量の増減に関与します"
 
-            Case MC_COL_NOBENAGA
+            Case fldId.URI_NAGASA
                 lblSetumei.Text = "【延べ長さ】在庫長さの増減に関与します"
 
-            Case MC_COL_SURYO
+            Case fldId.SUR
                 lblSetumei.Text = "【売上数量】単価区分がPなら員数、Kなら重量が自動設定されます"
 
-            Case MC_COL_KTANKA_KBN
+            Case fldId.G_TANKA_KBN
                 lblSetumei.Text = "【原価単価区分】P=員数×単価、K=重量×単価、のいずれかを指定できます。この指定に応じて売上原価が自動計算されます"
 
-            Case MC_COL_KTANKA
+            Case fldId.GENTANKA
                 lblSetumei.Text = "【売上原単価】商品コード入力時にマスタの原価計算法に応じて自動設定されます"
 
-            Case MC_COL_GENKA
+            Case fldId.GENKA
                 lblSetumei.Text = "【売上原価】棚卸評価法で倉庫別移動平均を採用している場合、在庫引落金額は丸め計算なしの売上原単価×員数または重量で計算された金額になります"
 
-            Case MC_COL_TANKA_KBN
+            Case fldId.TANKA_KBN
                 lblSetumei.Text = "【単価区分】P=員数×単価、K=重量×単価、のいずれかを指定できます。この指定に応じて売上金額が自動計算されます"
 
-            Case MC_COL_TANKA
+            Case fldId.TANKA
                 lblSetumei.Text = "【売上単価】商品コード入力時に運用設定や得意先の単価種類などに応じて自動設定されます。F3=売上単価履歴画面、F4(Space)=売上単価計算画面"
 
-            Case MC_COL_KINGAKU
+            Case fldId.KIN
                 lblSetumei.Text = "【売上金額】自動的に計算されますので基本的には入力不要です"
 
-            Case MC_COL_BIKO
+            Case fldId.BIKOU
                 lblSetumei.Text = "【備考】この明細に関するコメント等を入力します"
 
-            Case MC_COL_SIRCD
+            Case fldId.SIRSK_RM
                 lblSetumei.Text = "【仕入先】この明細の商品の仕入先を入力します。仕入先を入力することで同時仕入処理の対象になります"
 
-            Case MC_COL_CheckMark
+            Case fldId.CHECK_MK
                 lblSetumei.Text = "【チェックマーク】付箋代わりとして利用します"
 
-            Case MC_COL_ChokuKbn
+            Case fldId.CHOKUSO_FL
                 lblSetumei.Text = "【直送区分】直送の場合はチェックをつけてください"
 
-            Case MC_COL_SyoSyu
+            Case fldId.HIN_SYU_RM
                 lblSetumei.Text = "【商品種別】商品コード入力時にマスタの商品種別が自動設定されます"
 
-            Case MC_COL_TANI_JYURY
+            Case fldId.TANI_JUR
                 lblSetumei.Text = "【単位重量】寸法を入力すると自動計算されます"
 
-            Case MC_COL_ZEI_KBN
+            Case fldId.KAZEI_RM
                 lblSetumei.Text = "【課税区分】商品コード入力時にマスタの売上用課税区分が自動設定されます"
 
-            Case MC_COL_SETUDAN_KBN
+            Case fldId.CUT_KBN
                 ' Joining enum members with & gives their underlying numbers, so the text lists
                 ' the codes themselves, not member names.
-                lblSetumei.Text = "【切断賃区分】" & EnmSetudanKbn.None & "=切断なし、" & EnmSetudanKbn.SyohinTanka_SetudanTanka & "=商品単価＋切断賃単価、" & EnmSetudanKbn.SetuTanka & "=切断賃単価のみ　のいずれがを指定できます。「鋼種形状寸法別単価」の売上単価と切断単価をもとに、単価の初期値として採用します"
+                lblSetumei.Text = "【切断賃区分】" & CInt(FKDef.genmCutTnkKbn.None) & "=切断なし、" & CInt(FKDef.genmCutTnkKbn.CutPlus) & "=商品単価＋切断賃単価、" & CInt(FKDef.genmCutTnkKbn.CutOnly) & "=切断賃単価のみ　のいずれがを指定できます。「鋼種形状寸法別単価」の売上単価と切断単価をもとに、単価の初期値として採用します"
 
         End Select
 
@@ -720,7 +720,7 @@ Partial Public Class FRM_D11_001
             Dim sDenNo As String
 
             '採番
-            If FK01_GetSaiban(False, "5", m_KjnDate.DefaultDenYmd, m_Saiban.SAIBANHOU, m_Saiban.DATA_NO, m_Saiban.DEN_NO, sErrMsg, m_Saiban.MIN_NO, m_Saiban.MAX_NO) <> CMN_NORMAL Then
+            If FK01_GetSaiban(False, "5", m_KjnDate.DefaultDenYmd, m_Saiban.SAIBANHOU, m_Saiban.DATA_NO, m_Saiban.DEN_NO, sErrMsg, m_Saiban.MIN_NO, m_Saiban.MAX_NO) <> C_NORMAL Then
                 Exit Try
             End If
 

@@ -172,7 +172,7 @@ Partial Public Class FRM_D11_001
 		Const ERR_PGID_SUB_NAME As String = ":ErrCheck_Add_1"
 
 		' The result stays -255 on every GoTo END_PROC and on an exception. Only a run that
-		' reaches the end returns C_ERR_NOTHING.
+		' reaches the end returns C_NORMAL.
 		Dim intRtn As Integer = -255
 		Dim intTmp As Integer
 
@@ -207,11 +207,11 @@ Partial Public Class FRM_D11_001
 					.DenNo_Fr = txtDenNo.Text
 					.DenNo_To = txtDenNo.Text
 				End With
-				' The range search runs from this number to the same number. C_ERR_NOTHING means
+				' The range search runs from this number to the same number. C_NORMAL means
 				' the slip already exists, 15 means it was not found and entry continues, and any
 				' other code aborts with the message the search left in PO_ErrMsg.
 				intTmp = m_clsUri.GetDenpyoLst(lstData, PO_ErrMsg, True)
-				If intTmp = C_ERR_NOTHING Then		'正常終了
+				If intTmp = C_NORMAL Then		'正常終了
 					' The default button is No, so pressing Enter does not create a duplicate
 					' slip.
 					If MessageBox.Show("入力された伝票Noは既に存在していますが、" & vbCrLf & _
@@ -244,7 +244,7 @@ Partial Public Class FRM_D11_001
 				'★得意先マスタチェック
 				intTmp = GetTokskStruct(txtTokskCd.Text, "", MstDef.defFindSiyoKbn.All)		'使用区分チェックは中でやっている
 
-				If intTmp <> C_ERR_NOTHING Then
+				If intTmp <> C_NORMAL Then
 					PO_FocusCtl = txtTokskCd
 					If intTmp = 15 Then
 						PO_ErrMsg = "入力された得意先コードは存在しません。"
@@ -280,7 +280,7 @@ Partial Public Class FRM_D11_001
 
 			Else	'受注からの取り込み処理
 				intTmp = m_clsJyu.GetOneDenpyo(m_Target.JDATA_NO, rcJyu, PO_ErrMsg, False, m_SyukkaInfo)
-				If intTmp <> C_ERR_NOTHING Then
+				If intTmp <> C_NORMAL Then
 					PO_FocusCtl = txtJyuNo
 					If intTmp = 15 Then
 						PO_ErrMsg = "入力された受注Noは存在しません。"
@@ -294,14 +294,14 @@ Partial Public Class FRM_D11_001
 
 				' Code 15 (no cutting instructions) is accepted, so an order with no cutting data
 				' still converts. Any other failure stops the conversion.
-				If intTmp = C_ERR_NOTHING _
+				If intTmp = C_NORMAL _
 				OrElse intTmp = 15 Then
 
 					'伝票日付のデフォルトをセッション日付にする
 					ResetKjnDate(m_KjnDate.DefaultDenYmd, m_KjnDate.DefaultDenYmd, False, False)
 
 					intTmp = GetTokskStruct(rcJyu.TOKSK_CD, rcJyu.SEQSK_CD, MstDef.defFindSiyoKbn.All)
-					If intTmp <> C_ERR_NOTHING Then
+					If intTmp <> C_NORMAL Then
 						PO_FocusCtl = txtJyuNo
 						If intTmp = 15 Then
 							PO_ErrMsg = "システムエラーです。" & vbCrLf & vbCrLf & _
@@ -332,7 +332,7 @@ Partial Public Class FRM_D11_001
 
 					'６−２	受注伝票のデータを売上伝票にコピー
 					intTmp = MakeUriData_From_JyuData(rcJyu, lstCut, m_UriNew, PO_ErrMsg)
-					If intTmp <> C_ERR_NOTHING Then
+					If intTmp <> C_NORMAL Then
 						PO_FocusCtl = txtJyuNo
 						GoTo END_PROC
 					End If
@@ -376,7 +376,7 @@ Partial Public Class FRM_D11_001
 				.USE_LASTTANKA = gkinoURI_USE_LASTTANKA
 			End With
 
-			intRtn = C_ERR_NOTHING
+			intRtn = C_NORMAL
 
 END_PROC:
 		Catch ex As Exception

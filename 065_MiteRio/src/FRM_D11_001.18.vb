@@ -361,11 +361,12 @@ Partial Public Class FRM_D11_001
                     End If
                     '番号範囲でデータが修正されていたか
                     isErr = False
-                    ' A MAX_NO of 0 means no upper limit. This branch checks JDATA_NO.
+                    ' A MAX_NO of 0 means no upper limit. Like the edit branch, this checks the
+                    ' slip's own DATA_NO (売上の採番範囲).
                     If Not (m_Saiban.MAX_NO = 0) Then
-                        If (m_Saiban.MIN_NO > m_UriNew.JDATA_NO OrElse m_Saiban.MAX_NO < m_UriNew.JDATA_NO) Then isErr = True
+                        If (m_Saiban.MIN_NO > m_UriNew.DATA_NO OrElse m_Saiban.MAX_NO < m_UriNew.DATA_NO) Then isErr = True
                     Else
-                        If (m_Saiban.MIN_NO > m_UriNew.JDATA_NO) Then isErr = True
+                        If (m_Saiban.MIN_NO > m_UriNew.DATA_NO) Then isErr = True
                     End If
                     If isErr Then
                         m_GamenKyoka.DbKousin = False
@@ -450,7 +451,7 @@ Partial Public Class FRM_D11_001
                 If m_GamenKyoka.EditValue Then
 
                     If m_Toksk.SOKUDEN_FL = FKDef.genmSokudenFl.Sokuden OrElse FK01.gkinoURI_USE_SOKUDEN Then
-                        If m_Toksk.NHN_PRN_FL <> FKDef.genmNhnPrnFl_Tk.No Then
+                        If m_Toksk.NHN_PRN_FL <> FKDef.genmNhnPrnFl.Nasi Then
                             If FK01.FK01_Kengen_CanUse(m_nKyokaKbn_NhnLst) = True Then
                                 '仮発時はデフォルトチェックなしとする。
                                 With chkSokuden_Nouhin

@@ -232,7 +232,7 @@ Partial Public Class FRM_D11_001
             rtn = FK07_SetTaniLst(m_Tani, Me.cboEditor_Tani, sMsg, "", True)
             If rtn < 0 Then Return
 
-            rtn = FK07_SetKazeiLst(FKDef.genmZeibun.ziJyuchuuNoti, m_KazeiUri, Me.cboEditor_Kazei, sMsg, False)
+            rtn = FK07_SetKazeiLst(FKDef.genmZeibun.Uri, m_KazeiUri, Me.cboEditor_Kazei, sMsg, False)
             If rtn < 0 Then Return
 
             With m_KjnDate
@@ -486,7 +486,7 @@ Partial Public Class FRM_D11_001
         ' forward), but the close still goes ahead because the exception is caught here.
         Try
             Call FK03Uri.EndSansyo()
-            Call FK03Jyu.EndSansyo()
+            Call OrderLookup.EndSansyo()
             Call FK03JyuMei.EndSansyo()
             Call FK01_WriteOpeLog("終了", "")
 

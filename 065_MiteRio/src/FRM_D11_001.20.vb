@@ -356,7 +356,7 @@ Partial Public Class FRM_D11_001
 
                                     Select Case tmpUriBd.Hin_GENKA_HOU
 
-                                        Case FKDef.genmGenkaHou.UpFixPremium
+                                        Case FKDef.genmGenkaHou.StandardCost
                                             '原単価区分が「重量」の時
                                             ' 　→ 重量の標準原単価を初期表示する
                                             '   それ以外の時
@@ -637,7 +637,7 @@ Partial Public Class FRM_D11_001
                                 Else
                                     Select Case tmpUriBd.Hin_GENKA_HOU
 
-                                        Case FKDef.genmGenkaHou.UpFixPremium
+                                        Case FKDef.genmGenkaHou.StandardCost
                                             '原単価区分が「重量」の時
                                             ' 　→ 重量の標準原単価を初期表示する
                                             '   それ以外の時

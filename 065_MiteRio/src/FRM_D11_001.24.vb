@@ -67,7 +67,7 @@ Partial Public Class FRM_D11_001
             dt_Calc.Columns.Add("New_JUR", Type.GetType("System.Decimal"))
 
             Select Case m_Mode
-                Case MyMode.UpdNyuDel, MyMode.UpdNyuIns
+                Case MyMode.Edit_1, MyMode.Edit_2, MyMode.Delete_1, MyMode.Delete_2
                     For i As Integer = 0 To m_UriOld.Bd.Count - 1
                         ' Only old lines of this warehouse and item that carry a lot serial are
                         ' counted.
@@ -93,7 +93,7 @@ Partial Public Class FRM_D11_001
                                 dr.Item("NEW_LOT_RENBAN") = 0
                                 'Old_INSU, Old_JUR
                                 Select Case m_UriOld.Bd(i).DENKU_CD
-                                    Case FK02.C_DenKbn_511_UriageUther, FK02.C_DenKbn_521_sales
+                                    Case "511", "521"
                                         dr.Item("Old_INSU") = .INSU
                                         dr.Item("Old_JUR") = .JUR
                                     Case Else
@@ -110,7 +110,7 @@ Partial Public Class FRM_D11_001
             End Select
 
             Select Case m_Mode
-                Case MyMode.InsNyu, MyMode.UpdNyuIns
+                Case MyMode.Add_1, MyMode.Add_2, MyMode.Edit_1, MyMode.Edit_2
                     Dim lastSpd As Integer = spd1_Main.RowCount - 1
                     ' When row adding is allowed, the last DanSuu rows are the empty entry record,
                     ' so they are cut off before the loop.
@@ -418,8 +418,8 @@ Partial Public Class FRM_D11_001
 
 
             ' Kinds 511 and 521 always open the dialog in mode 1, whatever PI_KeyDownF3 is.
-            If PI_DENKU_CD = FK02.C_DenKbn_511_UriageUther Or
-                    PI_DENKU_CD = FK02.C_DenKbn_521_sales Then
+            If PI_DENKU_CD = "511" Or
+                    PI_DENKU_CD = "521" Then
                 sts = FK13Lot.ShowSansyo(Me, arg, PO_SelLot, 1, False)
             Else
                 If PI_KeyDownF3 Then

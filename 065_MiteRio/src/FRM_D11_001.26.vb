@@ -135,7 +135,7 @@ Partial Public Class FRM_D11_001
             ' The default for a missing product master is written into the SQL from the same enum
             ' the value is cast to below. A NULL lot flag therefore arrives as lmNotUse. The other
             ' FKDef defaults in this SELECT follow the same rule.
-            str_SQL.AppendLine(" ISNULL(M52.LOT_FL, " & CInt(FKDef.genmLotFl.lmNotUse) & ") AS Hin_LOT_FL, ")                            '// 品マスタ：ロットフラグ
+            str_SQL.AppendLine(" ISNULL(M52.LOT_FL, " & CInt(FKDef.genmLotFl.Normal) & ") AS Hin_LOT_FL, ")                            '// 品マスタ：ロットフラグ
             str_SQL.AppendLine(" ISNULL(M52.KAZEI_URICD, '') AS Hin_KAZEI_URICD, ")                     '// 品マスタ：課税売上
             str_SQL.AppendLine(" ISNULL(M52.KAZEI_SIRCD, '') AS Hin_KAZEI_SIRCD, ")                     '// 品マスタ：課税仕入
             str_SQL.AppendLine(" ISNULL(M52.SUR_HGEN_TNK_NUKI, 0) AS Hin_SUR_HGEN_TNK_NUKI, ")          '// 品マスタ：数量自動計算単価
@@ -143,17 +143,17 @@ Partial Public Class FRM_D11_001
             str_SQL.AppendLine(" ISNULL(M52.SUR_ZAI_TNK, 0) AS Hin_SUR_ZAI_TNK, ")                      '// 品マスタ：仮単価
             str_SQL.AppendLine(" ISNULL(M52.JUR_ZAI_TNK, 0) AS Hin_JUR_ZAI_TNK, ")                      '// 品マスタ：仮単価
             str_SQL.AppendLine(" ISNULL(M52.LEAD_TIME, 0) AS Hin_LEAD_TIME, ")                          '// 品マスタ：リードタイム
-            str_SQL.AppendLine(" ISNULL(M52.ZAIKO_YOUHI, " & CInt(FKDef.genmZaikoYouhi.lmNotUse) & ") AS Hin_ZAIKO_YOUHI, ")                            '// 品マスタ：在庫用否
-            str_SQL.AppendLine(" ISNULL(M52.GENKA_HOU, " & CInt(FKDef.genmGenkaHou.lmNotUse) & ") AS Hin_GENKA_HOU, ")                              '// 品マスタ：原単価方法
+            str_SQL.AppendLine(" ISNULL(M52.ZAIKO_YOUHI, " & CInt(FKDef.genmZaikoYouhi.NotNeed) & ") AS Hin_ZAIKO_YOUHI, ")                            '// 品マスタ：在庫用否
+            str_SQL.AppendLine(" ISNULL(M52.GENKA_HOU, " & CInt(FKDef.genmGenkaHou.StandardCost) & ") AS Hin_GENKA_HOU, ")                              '// 品マスタ：原単価方法
             ' Unlike the other flag defaults, a missing product master makes the quantity
             ' management class lmSurKanri here, not a "not used" value.
-            str_SQL.AppendLine(" ISNULL(M52.SUR_KANRI_KBN, " & CInt(FKDef.genmSurKanriKbn.lmSurKanri) & ") AS Hin_SUR_KANRI_KBN, ")                              '// 品マスタ：数量管理区分
-            str_SQL.AppendLine(" ISNULL(M52.KNG_HSU_FL, " & CInt(FKDef.genmKngHsuFl.lmNotUse) & ") AS Hin_KNG_HSU_FL, ")                                '// 品マスタ：金額計算フラグ
-            str_SQL.AppendLine(" ISNULL(M52.YOTEI_SUR_YOUHI, " & CInt(FKDef.genmYoteiSurYouhi.lmNotUse) & ") AS Hin_YOTEI_SUR_YOUHI, ")                          '// 品マスタ：予定数量用否
+            str_SQL.AppendLine(" ISNULL(M52.SUR_KANRI_KBN, " & CInt(FKDef.genmSurKanriKbn.KanriSur) & ") AS Hin_SUR_KANRI_KBN, ")                              '// 品マスタ：数量管理区分
+            str_SQL.AppendLine(" ISNULL(M52.KNG_HSU_FL, " & CInt(FKDef.genmKngHsuFl.Down) & ") AS Hin_KNG_HSU_FL, ")                                '// 品マスタ：金額計算フラグ
+            str_SQL.AppendLine(" ISNULL(M52.YOTEI_SUR_YOUHI, " & CInt(FKDef.genmYoteiSurYouhi.NotNeed) & ") AS Hin_YOTEI_SUR_YOUHI, ")                          '// 品マスタ：予定数量用否
             str_SQL.AppendLine(" ISNULL(M52.YOTEI_SUR, 0) AS Hin_YOTEI_SUR, ")                          '// 品マスタ：標本数量
             str_SQL.AppendLine(" ISNULL(M52.KOUSYU_CD, '') AS Hin_KOUSYU_CD, ")                         '// 品マスタ：工種CD
             str_SQL.AppendLine(" ISNULL(M52.KEIJOU_CD, '') AS Hin_KEIJOU_CD, ")                         '// 品マスタ：形状CD
-            str_SQL.AppendLine(" ISNULL(M12.JUR_KEI_FL, " & CInt(FKDef.genmJurKeiFl.lmNotUse) & ") AS Kei_JUR_KEI_FL ")                              '// 形状マスタ：重量計算フラグ
+            str_SQL.AppendLine(" ISNULL(M12.JUR_KEI_FL, " & CInt(FKDef.genmJurKeiFl.NotNeed) & ") AS Kei_JUR_KEI_FL ")                              '// 形状マスタ：重量計算フラグ
             str_SQL.AppendLine("FROM ")
             str_SQL.AppendLine(" D06_JYU_HD AS D06 ")
             ' INNER JOIN: a body line whose header row is missing returns nothing and is reported
@@ -210,7 +210,7 @@ Partial Public Class FRM_D11_001
             str_SQL.AppendLine(" D07.DENKU_CD IN ('410', '420', '412', '422', '413', '423') AND ")      '// 包丁、ナイフ、鉄工品
             ' Lines flagged as shipped are excluded. A NULL SYUKKA_FL also fails this test,
             ' because a comparison with NULL is not true in SQL.
-            str_SQL.AppendLine(" D07.SYUKKA_FL <> " & CInt(FKDef.genmSyukkaFl.lmZumi) & " AND ")        '// 出荷フラグ：済以外
+            str_SQL.AppendLine(" D07.SYUKKA_FL <> " & CInt(FKDef.genmSyukkaFl.All) & " AND ")        '// 出荷フラグ：済以外
             ' The company code is placed inside single quotes with any embedded quote doubled, so
             ' it stays a single string literal.
             str_SQL.AppendLine(" D07.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")

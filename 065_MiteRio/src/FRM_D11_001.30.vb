@@ -45,9 +45,9 @@ Partial Public Class FRM_D11_001
 
         Dim WW_Zeiritsu As Integer
 
-        Dim WW_MeiCut As New gtypCut
-        Dim WW_listMeaiCut As New List(Of gtypCut)
-        Dim WW_currZaikoRec As New gtypCut      '対象倉庫の現在庫レコード(退避用)
+        Dim WW_MeiCut As New CLS_D63_Cut.gtypCut
+        Dim WW_listMeaiCut As New List(Of CLS_D63_Cut.gtypCut)
+        Dim WW_currZaikoRec As New CLS_D63_Cut.gtypCut      '対象倉庫の現在庫レコード(退避用)
 
         Dim WW_NewRowFlg As Boolean = False
         '******************************************************************************
@@ -201,25 +201,25 @@ Partial Public Class FRM_D11_001
                         '***********
                         '* 番号採番
                         '***********
-                        SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(FLDNO_DENKU_NO).Dan, .Fld(FLDNO_DENKU_NO).Retu, PI_MeiJLineNoInput.Hd_JDATA_NO)      'データNo
+                        SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(fldId.JDATA_NO).Dan, .Fld(fldId.JDATA_NO).Retu, PI_MeiJLineNoInput.Hd_JDATA_NO)      'データNo
                         ' The order keys are copied to every split row, so each row traces back to
                         ' the same order line and SEQ.
-                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(FLDNO_JUCHU_NO).Dan, .Fld(FLDNO_JUCHU_NO).Retu, PI_MeiJLineNoInput.Hd_JYU_NO)            '受注no
-                        SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(FLDNO_DATA_CNTER).Dan, .Fld(FLDNO_DATA_CNTER).Retu, PI_MeiJLineNoInput.Hd_CNTER)        'データ世代
-                        SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(FLDNO_JUCHU_SEQ).Dan, .Fld(FLDNO_JUCHU_SEQ).Retu, PI_MeiJLineNoInput.JMEI_SEQ)         '受注明細SEQ
-                        SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(FLDNO_LINE_NO).Dan, .Fld(FLDNO_LINE_NO).Retu, PI_MeiJLineNoInput.LINE_NO)               '行No
+                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldId.JYU_NO).Dan, .Fld(fldId.JYU_NO).Retu, PI_MeiJLineNoInput.Hd_JYU_NO)            '受注no
+                        SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(fldId.JCNTER).Dan, .Fld(fldId.JCNTER).Retu, PI_MeiJLineNoInput.Hd_CNTER)        'データ世代
+                        SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(fldId.JMEI_SEQ).Dan, .Fld(fldId.JMEI_SEQ).Retu, PI_MeiJLineNoInput.JMEI_SEQ)         '受注明細SEQ
+                        SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(fldId.JLINE_NO).Dan, .Fld(fldId.JLINE_NO).Retu, PI_MeiJLineNoInput.LINE_NO)               '行No
 
                         '**************************************
                         '* 取得した伝区Noで伝区マスタを参照し、各種内容を取得
                         '**************************************
                         '── 伝区No、伝区略称
-                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(FLDNO_DENKU_CD).Dan, .Fld(FLDNO_DENKU_CD).Retu, WW_DenkuCd)
+                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu, WW_DenkuCd)
                         ' The short name comes from the master entry for the chosen code, not from
                         ' the order line.
-                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(FLDNO_DENKU_RM).Dan, .Fld(FLDNO_DENKU_RM).Retu, m_DenkuUri(WW_DenkuIdx).DENKU_RM)
+                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldId.DENKU_RM).Dan, .Fld(fldId.DENKU_RM).Retu, m_DenkuUri(WW_DenkuIdx).DENKU_RM)
 
                         '── 売上計上区分　= 1 (伝票集計枚数に0件を計上する)
-                        SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(FLDNO_URI_KEIJYOU_KBN).Dan, .Fld(FLDNO_URI_KEIJYOU_KBN).Retu, 1)
+                        SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(fldId.URI_KEIJYOU_KBN).Dan, .Fld(fldId.URI_KEIJYOU_KBN).Retu, 1)
 
                         '**************************************
                         '* 『倉庫』
@@ -227,8 +227,8 @@ Partial Public Class FRM_D11_001
                         If FK01.gunyUSE_SOUKO = genmKyokaKbn.Ari Then
 
                             '── 倉庫コード、倉庫名称
-                            SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(FLDNO_SOUKO_CD).Dan, .Fld(FLDNO_SOUKO_CD).Retu, PI_MeiJLineNoInput.SOUKO_CD)
-                            SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(FLDNO_SOUKO_RM).Dan, .Fld(FLDNO_SOUKO_RM).Retu, PI_MeiJLineNoInput.SOUKO_RM)
+                            SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldId.SOUKO_CD).Dan, .Fld(fldId.SOUKO_CD).Retu, PI_MeiJLineNoInput.SOUKO_CD)
+                            SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, PI_MeiJLineNoInput.SOUKO_RM)
 
                         End If
 
@@ -247,105 +247,105 @@ Partial Public Class FRM_D11_001
                         '* 重量荷姿3、
                         '* 重量荷姿4、
                         '******************************************************************************
-                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(FLDNO_HIN_CD).Dan, .Fld(FLDNO_HIN_CD).Retu, PI_MeiJLineNoInput.HIN_CD)
+                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu, PI_MeiJLineNoInput.HIN_CD)
 
-                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(FLDNO_SUNPOU_TANI_RYOU_1).Dan, .Fld(FLDNO_SUNPOU_TANI_RYOU_1).Retu, PI_MeiJLineNoInput.SUNPOU_1)
-                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(FLDNO_SUNPOU_TANI_RYOU_2).Dan, .Fld(FLDNO_SUNPOU_TANI_RYOU_2).Retu, PI_MeiJLineNoInput.SUNPOU_2)
-                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(FLDNO_SUNPOU_TANI_RYOU_3).Dan, .Fld(FLDNO_SUNPOU_TANI_RYOU_3).Retu, PI_MeiJLineNoInput.SUNPOU_3)
-                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(FLDNO_SUNPOU_TANI_RYOU_4).Dan, .Fld(FLDNO_SUNPOU_TANI_RYOU_4).Retu, PI_MeiJLineNoInput.SUNPOU_4)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.SUNPOU_1).Dan, .Fld(fldId.SUNPOU_1).Retu, PI_MeiJLineNoInput.SUNPOU_1)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.SUNPOU_2).Dan, .Fld(fldId.SUNPOU_2).Retu, PI_MeiJLineNoInput.SUNPOU_2)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.SUNPOU_3).Dan, .Fld(fldId.SUNPOU_3).Retu, PI_MeiJLineNoInput.SUNPOU_3)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.SUNPOU_4).Dan, .Fld(fldId.SUNPOU_4).Retu, PI_MeiJLineNoInput.SUNPOU_4)
 
-                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(FLDNO_SUR_TAN_KOSU_1).Dan, .Fld(FLDNO_SUR_TAN_KOSU_1).Retu, PI_MeiJLineNoInput.KOUSA_1_P)
-                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(FLDNO_SUR_TAN_KOSU_DEN_MOTO_1).Dan, .Fld(FLDNO_SUR_TAN_KOSU_DEN_MOTO_1).Retu, PI_MeiJLineNoInput.KOUSA_1_N)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.KOUSA_1_P).Dan, .Fld(fldId.KOUSA_1_P).Retu, PI_MeiJLineNoInput.KOUSA_1_P)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.KOUSA_1_N).Dan, .Fld(fldId.KOUSA_1_N).Retu, PI_MeiJLineNoInput.KOUSA_1_N)
 
-                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(FLDNO_SUR_TAN_KOSU_2).Dan, .Fld(FLDNO_SUR_TAN_KOSU_2).Retu, PI_MeiJLineNoInput.KOUSA_2_P)
-                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(FLDNO_SUR_TAN_KOSU_DEN_MOTO_2).Dan, .Fld(FLDNO_SUR_TAN_KOSU_DEN_MOTO_2).Retu, PI_MeiJLineNoInput.KOUSA_2_N)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.KOUSA_2_P).Dan, .Fld(fldId.KOUSA_2_P).Retu, PI_MeiJLineNoInput.KOUSA_2_P)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.KOUSA_2_N).Dan, .Fld(fldId.KOUSA_2_N).Retu, PI_MeiJLineNoInput.KOUSA_2_N)
 
-                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(FLDNO_SUR_TAN_KOSU_3).Dan, .Fld(FLDNO_SUR_TAN_KOSU_3).Retu, PI_MeiJLineNoInput.KOUSA_3_P)
-                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(FLDNO_SUR_TAN_KOSU_DEN_MOTO_3).Dan, .Fld(FLDNO_SUR_TAN_KOSU_DEN_MOTO_3).Retu, PI_MeiJLineNoInput.KOUSA_3_N)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.KOUSA_3_P).Dan, .Fld(fldId.KOUSA_3_P).Retu, PI_MeiJLineNoInput.KOUSA_3_P)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.KOUSA_3_N).Dan, .Fld(fldId.KOUSA_3_N).Retu, PI_MeiJLineNoInput.KOUSA_3_N)
 
-                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(FLDNO_SUR_TAN_KOSU_4).Dan, .Fld(FLDNO_SUR_TAN_KOSU_4).Retu, PI_MeiJLineNoInput.KOUSA_4_P)
-                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(FLDNO_SUR_TAN_KOSU_DEN_MOTO_4).Dan, .Fld(FLDNO_SUR_TAN_KOSU_DEN_MOTO_4).Retu, PI_MeiJLineNoInput.KOUSA_4_N)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.KOUSA_4_P).Dan, .Fld(fldId.KOUSA_4_P).Retu, PI_MeiJLineNoInput.KOUSA_4_P)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.KOUSA_4_N).Dan, .Fld(fldId.KOUSA_4_N).Retu, PI_MeiJLineNoInput.KOUSA_4_N)
 
-                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(FLDNO_HIN_NM1).Dan, .Fld(FLDNO_HIN_NM1).Retu, PI_MeiJLineNoInput.HIN_NM1)
-                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(FLDNO_KIKAKU).Dan, .Fld(FLDNO_KIKAKU).Retu, PI_MeiJLineNoInput.KIKAKU)
+                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu, PI_MeiJLineNoInput.HIN_NM1)
+                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldId.KIKAKU).Dan, .Fld(fldId.KIKAKU).Retu, PI_MeiJLineNoInput.KIKAKU)
 
-                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(FLDNO_HIN_JIGYOU_CD).Dan, .Fld(FLDNO_HIN_JIGYOU_CD).Retu, PI_MeiJLineNoInput.Hin_JIGYOU_CD) '事業所コード
-                        SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(FLDNO_HIN_JUR_HSU_FL).Dan, .Fld(FLDNO_HIN_JUR_HSU_FL).Retu, PI_MeiJLineNoInput.Hin_JUR_HSU_FL)
-                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(FLDNO_KOUSYU_CD).Dan, .Fld(FLDNO_KOUSYU_CD).Retu, PI_MeiJLineNoInput.Hin_KOUSYU_CD)
-                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(FLDNO_KEIJOU_CD).Dan, .Fld(FLDNO_KEIJOU_CD).Retu, PI_MeiJLineNoInput.Hin_KEIJOU_CD)
-                        SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(FLDNO_KONPOU_JUR_KEI_FL).Dan, .Fld(FLDNO_KONPOU_JUR_KEI_FL).Retu, PI_MeiJLineNoInput.Kei_JUR_KEI_FL)
-                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(FLDNO_KOU_HIJYU).Dan, .Fld(FLDNO_KOU_HIJYU).Retu, PI_MeiJLineNoInput.Kou_HIJYU)
-                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(FLDNO_HYO_METUKE).Dan, .Fld(FLDNO_HYO_METUKE).Retu, PI_MeiJLineNoInput.Hyo_METUKE)
+                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldId.Hin_JIGYOU_CD).Dan, .Fld(fldId.Hin_JIGYOU_CD).Retu, PI_MeiJLineNoInput.Hin_JIGYOU_CD) '事業所コード
+                        SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(fldId.Hin_JUR_HSU_FL).Dan, .Fld(fldId.Hin_JUR_HSU_FL).Retu, PI_MeiJLineNoInput.Hin_JUR_HSU_FL)
+                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldId.Hin_KOUSYU_CD).Dan, .Fld(fldId.Hin_KOUSYU_CD).Retu, PI_MeiJLineNoInput.Hin_KOUSYU_CD)
+                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldId.Hin_KEIJOU_CD).Dan, .Fld(fldId.Hin_KEIJOU_CD).Retu, PI_MeiJLineNoInput.Hin_KEIJOU_CD)
+                        SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(fldId.Kei_JUR_KEI_FL).Dan, .Fld(fldId.Kei_JUR_KEI_FL).Retu, PI_MeiJLineNoInput.Kei_JUR_KEI_FL)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.Kou_HIJYU).Dan, .Fld(fldId.Kou_HIJYU).Retu, PI_MeiJLineNoInput.Kou_HIJYU)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.Hyo_METUKE).Dan, .Fld(fldId.Hyo_METUKE).Retu, PI_MeiJLineNoInput.Hyo_METUKE)
 
                         '当日在庫管理関連
-                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(FLDNO_LOT_FL).Dan, .Fld(FLDNO_LOT_FL).Retu, PI_MeiJLineNoInput.Hin_LOT_FL)
-                        SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(FLDNO_ZAIKO_YOUHI).Dan, .Fld(FLDNO_ZAIKO_YOUHI).Retu, PI_MeiJLineNoInput.Hin_ZAIKO_YOUHI)
-                        SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(FLDNO_GENKA_HOU).Dan, .Fld(FLDNO_GENKA_HOU).Retu, PI_MeiJLineNoInput.Hin_GENKA_HOU)
-                        SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(FLDNO_SUR_KANRI_KBN).Dan, .Fld(FLDNO_SUR_KANRI_KBN).Retu, PI_MeiJLineNoInput.Hin_SUR_KANRI_KBN)
-                        SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(FLDNO_KNG_HSU_FL).Dan, .Fld(FLDNO_KNG_HSU_FL).Retu, PI_MeiJLineNoInput.Hin_KNG_HSU_FL)
-                        SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(FLDNO_YOTEI_SUR_YOUHI).Dan, .Fld(FLDNO_YOTEI_SUR_YOUHI).Retu, PI_MeiJLineNoInput.Hin_YOTEI_SUR_YOUHI)
-                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(FLDNO_YOTEI_SUR).Dan, .Fld(FLDNO_YOTEI_SUR).Retu, PI_MeiJLineNoInput.Hin_YOTEI_SUR)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.Hin_LOT_FL).Dan, .Fld(fldId.Hin_LOT_FL).Retu, PI_MeiJLineNoInput.Hin_LOT_FL)
+                        SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(fldId.Hin_ZAIKO_YOUHI).Dan, .Fld(fldId.Hin_ZAIKO_YOUHI).Retu, PI_MeiJLineNoInput.Hin_ZAIKO_YOUHI)
+                        SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(fldId.Hin_GENKA_HOU).Dan, .Fld(fldId.Hin_GENKA_HOU).Retu, PI_MeiJLineNoInput.Hin_GENKA_HOU)
+                        SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(fldId.Hin_SUR_KANRI_KBN).Dan, .Fld(fldId.Hin_SUR_KANRI_KBN).Retu, PI_MeiJLineNoInput.Hin_SUR_KANRI_KBN)
+                        SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(fldId.Hin_KNG_HSU_FL).Dan, .Fld(fldId.Hin_KNG_HSU_FL).Retu, PI_MeiJLineNoInput.Hin_KNG_HSU_FL)
+                        SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(fldId.Hin_YOTEI_SUR_YOUHI).Dan, .Fld(fldId.Hin_YOTEI_SUR_YOUHI).Retu, PI_MeiJLineNoInput.Hin_YOTEI_SUR_YOUHI)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.Hin_YOTEI_SUR).Dan, .Fld(fldId.Hin_YOTEI_SUR).Retu, PI_MeiJLineNoInput.Hin_YOTEI_SUR)
 
                         '*** 品種コード、品種名称
-                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(FLDNO_HIN_SYU_CD).Dan, .Fld(FLDNO_HIN_SYU_CD).Retu, PI_MeiJLineNoInput.HIN_SYU_CD)
-                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(FLDNO_HIN_SYU_RM).Dan, .Fld(FLDNO_HIN_SYU_RM).Retu, PI_MeiJLineNoInput.HIN_SYU_RM)
-                        SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(FLDNO_HIN_SYU_BNR).Dan, .Fld(FLDNO_HIN_SYU_BNR).Retu, PI_MeiJLineNoInput.HIN_SYU_BNR)
+                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldId.HIN_SYU_CD).Dan, .Fld(fldId.HIN_SYU_CD).Retu, PI_MeiJLineNoInput.HIN_SYU_CD)
+                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldId.HIN_SYU_RM).Dan, .Fld(fldId.HIN_SYU_RM).Retu, PI_MeiJLineNoInput.HIN_SYU_RM)
+                        SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu, PI_MeiJLineNoInput.HIN_SYU_BNR)
 
 
                         '**************************
                         '* 『数量』＆『重量』
                         '**************************
                         '（単位）数量名称
-                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(FLDNO_SUR_TANI_NM).Dan, .Fld(FLDNO_SUR_TANI_NM).Retu, PI_MeiJLineNoInput.SUR_TANI_NM)
+                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldId.SUR_TANI_NM).Dan, .Fld(fldId.SUR_TANI_NM).Retu, PI_MeiJLineNoInput.SUR_TANI_NM)
                         '単価区分
-                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(FLDNO_G_TANKA_KBN).Dan, .Fld(FLDNO_G_TANKA_KBN).Retu, PI_MeiJLineNoInput.G_TANKA_KBN)
+                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldId.G_TANKA_KBN).Dan, .Fld(fldId.G_TANKA_KBN).Retu, PI_MeiJLineNoInput.G_TANKA_KBN)
                         '単価区分
-                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(FLDNO_TANKA_KBN).Dan, .Fld(FLDNO_TANKA_KBN).Retu, PI_MeiJLineNoInput.TANKA_KBN)
+                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldId.TANKA_KBN).Dan, .Fld(fldId.TANKA_KBN).Retu, PI_MeiJLineNoInput.TANKA_KBN)
 
                         '**************************
                         '*　"付記"
                         '**************************
-                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(FLDNO_BIKOU).Dan, .Fld(FLDNO_BIKOU).Retu, PI_MeiJLineNoInput.BIKOU)
+                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldId.BIKOU).Dan, .Fld(fldId.BIKOU).Retu, PI_MeiJLineNoInput.BIKOU)
 
                         '**************************
                         '*　"仕入先"
                         '**************************
-                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(FLDNO_SIRSK_CD).Dan, .Fld(FLDNO_SIRSK_CD).Retu, PI_MeiJLineNoInput.SIRSK_CD)
-                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(FLDNO_SIRSK_RM).Dan, .Fld(FLDNO_SIRSK_RM).Retu, PI_MeiJLineNoInput.SIRSK_RM)
+                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldId.SIRSK_CD).Dan, .Fld(fldId.SIRSK_CD).Retu, PI_MeiJLineNoInput.SIRSK_CD)
+                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldId.SIRSK_RM).Dan, .Fld(fldId.SIRSK_RM).Retu, PI_MeiJLineNoInput.SIRSK_RM)
 
                         '**************************
                         '*「直送」
                         '**************************
-                        SpdComm.SetCellValue_Boolean(spd1_Main, wRow + .Fld(FLDNO_CHK_CHOKUSO).Dan, .Fld(FLDNO_CHK_CHOKUSO).Retu, (PI_MeiJLineNoInput.CHOKUSO_FL) <> 0)
+                        SpdComm.SetCellValue_Boolean(spd1_Main, wRow + .Fld(fldId.CHOKUSO_FL).Dan, .Fld(fldId.CHOKUSO_FL).Retu, (PI_MeiJLineNoInput.CHOKUSO_FL) <> 0)
 
                         '**************************
                         '*　"端尺区分"
                         '**************************
-                        SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(FLDNO_TAN_KBN).Dan, .Fld(FLDNO_TAN_KBN).Retu, PI_MeiJLineNoInput.CUT_KBN)
+                        SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(fldId.CUT_KBN).Dan, .Fld(fldId.CUT_KBN).Retu, PI_MeiJLineNoInput.CUT_KBN)
                         '単位重量
-                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(FLDNO_TANI_JUR).Dan, .Fld(FLDNO_TANI_JUR).Retu, PI_MeiJLineNoInput.TANI_JUR)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.TANI_JUR).Dan, .Fld(fldId.TANI_JUR).Retu, PI_MeiJLineNoInput.TANI_JUR)
 
                         '**************************
                         '* 『消費税率』
                         '**************************
-                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(FLDNO_KAZEI_CD).Dan, .Fld(FLDNO_KAZEI_CD).Retu, PI_MeiJLineNoInput.KAZEI_CD)
-                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(FLDNO_KAZEI_RM).Dan, .Fld(FLDNO_KAZEI_RM).Retu, PI_MeiJLineNoInput.KAZEI_RM)
+                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldId.KAZEI_CD).Dan, .Fld(fldId.KAZEI_CD).Retu, PI_MeiJLineNoInput.KAZEI_CD)
+                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldId.KAZEI_RM).Dan, .Fld(fldId.KAZEI_RM).Retu, PI_MeiJLineNoInput.KAZEI_RM)
 
                         '------消費税率
-                        SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(FLDNO_ZEI_RITSU).Dan, .Fld(FLDNO_ZEI_RITSU).Retu, WW_Zeiritsu)
+                        SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(fldId.ZEIRIT).Dan, .Fld(fldId.ZEIRIT).Retu, WW_Zeiritsu)
 
                         '出荷数--- 2014.03.18
-                        SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(FLDNO_SYUKKA_SUR).Dan, .Fld(FLDNO_SYUKKA_SUR).Retu, PI_MeiJLineNoInput.SyukkaCnt)
-                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(FLDNO_SYUKKA_INSU).Dan, .Fld(FLDNO_SYUKKA_INSU).Retu, PI_MeiJLineNoInput.SyukkaInsu)
-                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(FLDNO_SYUKKA_JYU).Dan, .Fld(FLDNO_SYUKKA_JYU).Retu, PI_MeiJLineNoInput.SyukkaJur)
-                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(FLDNO_SYUKKA_NAGASA).Dan, .Fld(FLDNO_SYUKKA_NAGASA).Retu, PI_MeiJLineNoInput.SyukkaNagasa)
-                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(FLDNO_SYUKKA_KIN).Dan, .Fld(FLDNO_SYUKKA_KIN).Retu, PI_MeiJLineNoInput.SyukkaKin)
+                        SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(fldId.SyukkaCnt_Other).Dan, .Fld(fldId.SyukkaCnt_Other).Retu, PI_MeiJLineNoInput.SyukkaCnt)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.SyukkaInsu_Other).Dan, .Fld(fldId.SyukkaInsu_Other).Retu, PI_MeiJLineNoInput.SyukkaInsu)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.SyukkaJur_Other).Dan, .Fld(fldId.SyukkaJur_Other).Retu, PI_MeiJLineNoInput.SyukkaJur)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.SyukkaNagasa_Other).Dan, .Fld(fldId.SyukkaNagasa_Other).Retu, PI_MeiJLineNoInput.SyukkaNagasa)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.SyukkaKin_Other).Dan, .Fld(fldId.SyukkaKin_Other).Retu, PI_MeiJLineNoInput.SyukkaKin)
 
                         '当転検在庫単価計算用
                         '　ロット単価
                         SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(62).Dan, .Fld(62).Retu, PI_MeiJLineNoInput.INSU)
                         SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(63).Dan, .Fld(63).Retu, PI_MeiJLineNoInput.JUR)
-                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(FLDNO_JYU_NAGASA).Dan, .Fld(FLDNO_JYU_NAGASA).Retu, PI_MeiJLineNoInput.JYU_NAGASA)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.JyuNagasa).Dan, .Fld(fldId.JyuNagasa).Retu, PI_MeiJLineNoInput.JYU_NAGASA)
                         SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(65).Dan, .Fld(65).Retu, PI_MeiJLineNoInput.KIN)
 
                         '請求書用数量単価計算
@@ -363,8 +363,8 @@ Partial Public Class FRM_D11_001
                             WW_Sur_LotTnk = PI_MeiJLineNoInput.Hin_SUR_HGEN_TNK_NUKI
                             WW_Jur_LotTnk = PI_MeiJLineNoInput.Hin_JUR_HGEN_TNK_NUKI
                         End If
-                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(FLDNO_SUR_HGENTANKA).Dan, .Fld(FLDNO_SUR_HGENTANKA).Retu, WW_Sur_LotTnk)
-                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(FLDNO_JUR_HGENTANKA).Dan, .Fld(FLDNO_JUR_HGENTANKA).Retu, WW_Jur_LotTnk)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.SurGenTnk_Standard).Dan, .Fld(fldId.SurGenTnk_Standard).Retu, WW_Sur_LotTnk)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.JurGenTnk_Standard).Dan, .Fld(fldId.JurGenTnk_Standard).Retu, WW_Jur_LotTnk)
 
                         '□在庫単価
                         '----------------------
@@ -379,22 +379,22 @@ Partial Public Class FRM_D11_001
                             WW_Sur_ZaiTnk = PI_MeiJLineNoInput.Hin_SUR_ZAI_TNK
                             WW_Jur_ZaiTnk = PI_MeiJLineNoInput.Hin_JUR_ZAI_TNK
                         End If
-                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(FLDNO_SUR_ZAI_TNK).Dan, .Fld(FLDNO_SUR_ZAI_TNK).Retu, WW_Sur_ZaiTnk)
-                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(FLDNO_JUR_ZAI_TNK).Dan, .Fld(FLDNO_JUR_ZAI_TNK).Retu, WW_Jur_ZaiTnk)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.SurZaikoTnk).Dan, .Fld(fldId.SurZaikoTnk).Retu, WW_Sur_ZaiTnk)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.JurZaikoTnk).Dan, .Fld(fldId.JurZaikoTnk).Retu, WW_Jur_ZaiTnk)
 
                         '数量
                         WW_SUR = WW_currZaikoRec.INSU
-                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(FLDNO_INSU).Dan, .Fld(FLDNO_INSU).Retu, WW_currZaikoRec.INSU)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.INSU).Dan, .Fld(fldId.INSU).Retu, WW_currZaikoRec.INSU)
                         WW_JUR = WW_currZaikoRec.JUR
-                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(FLDNO_JUR).Dan, .Fld(FLDNO_JUR).Retu, WW_currZaikoRec.JUR)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.JUR).Dan, .Fld(fldId.JUR).Retu, WW_currZaikoRec.JUR)
 
                         '売上長さ（数量単価計算用）
                         AutoCalc_UriNagasa(WW_currZaikoRec.SUNPOU_4, WW_currZaikoRec.INSU, WW_NAGASA)
-                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(FLDNO_URI_NAGASA).Dan, .Fld(FLDNO_URI_NAGASA).Retu, WW_NAGASA)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.URI_NAGASA).Dan, .Fld(fldId.URI_NAGASA).Retu, WW_NAGASA)
 
                         'ロットNo(在庫戻し時用)
-                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(FLDNO_URI_NAGASA).Dan, .Fld(FLDNO_URI_NAGASA).Retu, WW_currZaikoRec.LOT_NO)
-                        SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(FLDNO_URI_NAGASA).Dan, .Fld(FLDNO_URI_NAGASA).Retu, WW_currZaikoRec.LOT_RENBAN)
+                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldId.URI_NAGASA).Dan, .Fld(fldId.URI_NAGASA).Retu, WW_currZaikoRec.LOT_NO)
+                        SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(fldId.URI_NAGASA).Dan, .Fld(fldId.URI_NAGASA).Retu, WW_currZaikoRec.LOT_RENBAN)
 
                         '------------------------------------
                         '単価　＆　金額　＆　原単価　＆　原価
@@ -405,7 +405,7 @@ Partial Public Class FRM_D11_001
                             WW_SURYOU = WW_SUR
                         End If
 
-                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(FLDNO_SURYOU).Dan, .Fld(FLDNO_SURYOU).Retu, WW_SURYOU)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu, WW_SURYOU)
 
                         '計算で求めた原単価がゼロなら、受注明細の原単価を使用して掛け算で原価を算出する
                         '販売区分、仕入区分　= 510／520／511／521のいずれかの時
@@ -426,7 +426,7 @@ Partial Public Class FRM_D11_001
                                     If WW_GENTANKA = 0 Then
                                         Select Case PI_MeiJLineNoInput.Hin_GENKA_HOU
 
-                                            Case genmGenkaHou.Shoki     'データ起用
+                                            Case genmGenkaHou.StandardCost     'データ起用
                                                 '----------------------
                                                 '数量単価呼出 20200818
                                                 '----------------------
@@ -457,9 +457,9 @@ Partial Public Class FRM_D11_001
                                 WW_GENTANKA = 0
                         End Select
 
-                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(FLDNO_GEN_TANKA).Dan, .Fld(FLDNO_GEN_TANKA).Retu, WW_GENTANKA)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu, WW_GENTANKA)
                         WW_TANKA = PI_MeiJLineNoInput.TANKA
-                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(FLDNO_TANKA).Dan, .Fld(FLDNO_TANKA).Retu, WW_TANKA)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu, WW_TANKA)
 
                         If PI_MeiJLineNoInput.G_TANKA_KBN = "K" Then
                             ' Cost is the quantity times the cost unit price, rounded to whole
@@ -468,7 +468,7 @@ Partial Public Class FRM_D11_001
                         Else
                             WW_GENKA = Com07.COM07_RoundDecimal(WW_SUR * WW_GENTANKA, 0, Com07.Com07_RoundKbn.UpDown, False)
                         End If
-                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(FLDNO_GENKA).Dan, .Fld(FLDNO_GENKA).Retu, WW_GENKA)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, WW_GENKA)
 
                         '金額を計算し直す
                         If PI_MeiJLineNoInput.SyukkaCnt = 0 Then
@@ -495,7 +495,7 @@ Partial Public Class FRM_D11_001
                             End If
                         End If
 
-                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(FLDNO_KINGAKU).Dan, .Fld(FLDNO_KINGAKU).Retu, WW_KingakuTemp)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu, WW_KingakuTemp)
 
                         '段数再計算
                         SpdReNumber()
@@ -505,9 +505,9 @@ Partial Public Class FRM_D11_001
                         SpdInput_On_Genka(wRow, False)
 
                         'キー制御等
-                        spd1_Main.Cells(wRow + .Fld(FLDNO_NO).Dan, .Fld(FLDNO_NO).Retu).Locked = False
+                        spd1_Main.Cells(wRow + .Fld(fldId.JYU_NO).Dan, .Fld(fldId.JYU_NO).Retu).Locked = False
 
-                        SpdComm.SetCellState_Editable(spd1_Main, wRow + .Fld(FLDNO_NO).Dan, .Fld(FLDNO_NO).Retu, True)
+                        SpdComm.SetCellState_Editable(spd1_Main, wRow + .Fld(fldId.JYU_NO).Dan, .Fld(fldId.JYU_NO).Retu, True)
 
                         '１行単位のセルの色を設定
                         SpdSetCellState_OneLine(wRow)
@@ -585,21 +585,21 @@ Partial Public Class FRM_D11_001
                     '***********
                     '* 番号採番
                     '***********
-                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(FLDNO_DENKU_NO).Dan, .Fld(FLDNO_DENKU_NO).Retu, PI_MeiJLineNoInput.Hd_JDATA_NO)      'データNo
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FLDNO_JUCHU_NO).Dan, .Fld(FLDNO_JUCHU_NO).Retu, PI_MeiJLineNoInput.Hd_JYU_NO)            '受注no
-                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(FLDNO_DATA_CNTER).Dan, .Fld(FLDNO_DATA_CNTER).Retu, PI_MeiJLineNoInput.Hd_CNTER)       'データ世代
-                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(FLDNO_JUCHU_SEQ).Dan, .Fld(FLDNO_JUCHU_SEQ).Retu, PI_MeiJLineNoInput.JMEI_SEQ)         '受注明細SEQ
-                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(FLDNO_LINE_NO).Dan, .Fld(FLDNO_LINE_NO).Retu, PI_MeiJLineNoInput.LINE_NO)               '行No
+                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.JDATA_NO).Dan, .Fld(fldId.JDATA_NO).Retu, PI_MeiJLineNoInput.Hd_JDATA_NO)      'データNo
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.JYU_NO).Dan, .Fld(fldId.JYU_NO).Retu, PI_MeiJLineNoInput.Hd_JYU_NO)            '受注no
+                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.JCNTER).Dan, .Fld(fldId.JCNTER).Retu, PI_MeiJLineNoInput.Hd_CNTER)       'データ世代
+                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.JMEI_SEQ).Dan, .Fld(fldId.JMEI_SEQ).Retu, PI_MeiJLineNoInput.JMEI_SEQ)         '受注明細SEQ
+                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.JLINE_NO).Dan, .Fld(fldId.JLINE_NO).Retu, PI_MeiJLineNoInput.LINE_NO)               '行No
 
                     '**************************************
                     '* 取得した伝区Noで伝区マスタを参照し、各種内容を取得
                     '**************************************
                     '── 伝区No、伝区略称
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FLDNO_DENKU_CD).Dan, .Fld(FLDNO_DENKU_CD).Retu, WW_DenkuCd)
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FLDNO_DENKU_RM).Dan, .Fld(FLDNO_DENKU_RM).Retu, m_DenkuUri(WW_DenkuIdx).DENKU_RM)
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu, WW_DenkuCd)
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.DENKU_RM).Dan, .Fld(fldId.DENKU_RM).Retu, m_DenkuUri(WW_DenkuIdx).DENKU_RM)
 
                     '── 売上計上区分　= 1 (伝票集計枚数に0件を計上する)
-                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(FLDNO_URI_KEIJYOU_KBN).Dan, .Fld(FLDNO_URI_KEIJYOU_KBN).Retu, 1)
+                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.URI_KEIJYOU_KBN).Dan, .Fld(fldId.URI_KEIJYOU_KBN).Retu, 1)
 
                     '**************************************
                     '* 『倉庫』
@@ -607,8 +607,8 @@ Partial Public Class FRM_D11_001
                     If FK01.gunyUSE_SOUKO = genmKyokaKbn.Ari Then
 
                         '── 倉庫コード、倉庫名称
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FLDNO_SOUKO_CD).Dan, .Fld(FLDNO_SOUKO_CD).Retu, PI_MeiJLineNoInput.SOUKO_CD)
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FLDNO_SOUKO_RM).Dan, .Fld(FLDNO_SOUKO_RM).Retu, PI_MeiJLineNoInput.SOUKO_RM)
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_CD).Dan, .Fld(fldId.SOUKO_CD).Retu, PI_MeiJLineNoInput.SOUKO_CD)
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, PI_MeiJLineNoInput.SOUKO_RM)
 
                     End If
 
@@ -627,106 +627,106 @@ Partial Public Class FRM_D11_001
                     '* 重量荷姿3、
                     '* 重量荷姿4、
                     '******************************************************************************
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FLDNO_HIN_CD).Dan, .Fld(FLDNO_HIN_CD).Retu, PI_MeiJLineNoInput.HIN_CD)
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu, PI_MeiJLineNoInput.HIN_CD)
 
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FLDNO_SUNPOU_TANI_RYOU_1).Dan, .Fld(FLDNO_SUNPOU_TANI_RYOU_1).Retu, PI_MeiJLineNoInput.SUNPOU_1)
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FLDNO_SUNPOU_TANI_RYOU_2).Dan, .Fld(FLDNO_SUNPOU_TANI_RYOU_2).Retu, PI_MeiJLineNoInput.SUNPOU_2)
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FLDNO_SUNPOU_TANI_RYOU_3).Dan, .Fld(FLDNO_SUNPOU_TANI_RYOU_3).Retu, PI_MeiJLineNoInput.SUNPOU_3)
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FLDNO_SUNPOU_TANI_RYOU_4).Dan, .Fld(FLDNO_SUNPOU_TANI_RYOU_4).Retu, PI_MeiJLineNoInput.SUNPOU_4)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SUNPOU_1).Dan, .Fld(fldId.SUNPOU_1).Retu, PI_MeiJLineNoInput.SUNPOU_1)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SUNPOU_2).Dan, .Fld(fldId.SUNPOU_2).Retu, PI_MeiJLineNoInput.SUNPOU_2)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SUNPOU_3).Dan, .Fld(fldId.SUNPOU_3).Retu, PI_MeiJLineNoInput.SUNPOU_3)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SUNPOU_4).Dan, .Fld(fldId.SUNPOU_4).Retu, PI_MeiJLineNoInput.SUNPOU_4)
 
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FLDNO_SUR_TAN_KOSU_1).Dan, .Fld(FLDNO_SUR_TAN_KOSU_1).Retu, PI_MeiJLineNoInput.KOUSA_1_P)
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FLDNO_SUR_TAN_KOSU_DEN_MOTO_1).Dan, .Fld(FLDNO_SUR_TAN_KOSU_DEN_MOTO_1).Retu, PI_MeiJLineNoInput.KOUSA_1_N)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KOUSA_1_P).Dan, .Fld(fldId.KOUSA_1_P).Retu, PI_MeiJLineNoInput.KOUSA_1_P)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KOUSA_1_N).Dan, .Fld(fldId.KOUSA_1_N).Retu, PI_MeiJLineNoInput.KOUSA_1_N)
 
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FLDNO_SUR_TAN_KOSU_2).Dan, .Fld(FLDNO_SUR_TAN_KOSU_2).Retu, PI_MeiJLineNoInput.KOUSA_2_P)
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FLDNO_SUR_TAN_KOSU_DEN_MOTO_2).Dan, .Fld(FLDNO_SUR_TAN_KOSU_DEN_MOTO_2).Retu, PI_MeiJLineNoInput.KOUSA_2_N)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KOUSA_2_P).Dan, .Fld(fldId.KOUSA_2_P).Retu, PI_MeiJLineNoInput.KOUSA_2_P)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KOUSA_2_N).Dan, .Fld(fldId.KOUSA_2_N).Retu, PI_MeiJLineNoInput.KOUSA_2_N)
 
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FLDNO_SUR_TAN_KOSU_3).Dan, .Fld(FLDNO_SUR_TAN_KOSU_3).Retu, PI_MeiJLineNoInput.KOUSA_3_P)
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FLDNO_SUR_TAN_KOSU_DEN_MOTO_3).Dan, .Fld(FLDNO_SUR_TAN_KOSU_DEN_MOTO_3).Retu, PI_MeiJLineNoInput.KOUSA_3_N)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KOUSA_3_P).Dan, .Fld(fldId.KOUSA_3_P).Retu, PI_MeiJLineNoInput.KOUSA_3_P)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KOUSA_3_N).Dan, .Fld(fldId.KOUSA_3_N).Retu, PI_MeiJLineNoInput.KOUSA_3_N)
 
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FLDNO_SUR_TAN_KOSU_4).Dan, .Fld(FLDNO_SUR_TAN_KOSU_4).Retu, PI_MeiJLineNoInput.KOUSA_4_P)
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FLDNO_SUR_TAN_KOSU_DEN_MOTO_4).Dan, .Fld(FLDNO_SUR_TAN_KOSU_DEN_MOTO_4).Retu, PI_MeiJLineNoInput.KOUSA_4_N)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KOUSA_4_P).Dan, .Fld(fldId.KOUSA_4_P).Retu, PI_MeiJLineNoInput.KOUSA_4_P)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KOUSA_4_N).Dan, .Fld(fldId.KOUSA_4_N).Retu, PI_MeiJLineNoInput.KOUSA_4_N)
 
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FLDNO_HIN_NM1).Dan, .Fld(FLDNO_HIN_NM1).Retu, PI_MeiJLineNoInput.HIN_NM1)
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FLDNO_KIKAKU).Dan, .Fld(FLDNO_KIKAKU).Retu, PI_MeiJLineNoInput.KIKAKU)
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu, PI_MeiJLineNoInput.HIN_NM1)
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.KIKAKU).Dan, .Fld(fldId.KIKAKU).Retu, PI_MeiJLineNoInput.KIKAKU)
 
 
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FLDNO_HIN_JIGYOU_CD).Dan, .Fld(FLDNO_HIN_JIGYOU_CD).Retu, PI_MeiJLineNoInput.Hin_JIGYOU_CD) '事業所コード
-                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(FLDNO_HIN_JUR_HSU_FL).Dan, .Fld(FLDNO_HIN_JUR_HSU_FL).Retu, PI_MeiJLineNoInput.Hin_JUR_HSU_FL)
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FLDNO_KOUSYU_CD).Dan, .Fld(FLDNO_KOUSYU_CD).Retu, PI_MeiJLineNoInput.Hin_KOUSYU_CD)
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FLDNO_KEIJOU_CD).Dan, .Fld(FLDNO_KEIJOU_CD).Retu, PI_MeiJLineNoInput.Hin_KEIJOU_CD)
-                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(FLDNO_KONPOU_JUR_KEI_FL).Dan, .Fld(FLDNO_KONPOU_JUR_KEI_FL).Retu, PI_MeiJLineNoInput.Kei_JUR_KEI_FL)
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FLDNO_KOU_HIJYU).Dan, .Fld(FLDNO_KOU_HIJYU).Retu, PI_MeiJLineNoInput.Kou_HIJYU)
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FLDNO_HYO_METUKE).Dan, .Fld(FLDNO_HYO_METUKE).Retu, PI_MeiJLineNoInput.Hyo_METUKE)
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_JIGYOU_CD).Dan, .Fld(fldId.Hin_JIGYOU_CD).Retu, PI_MeiJLineNoInput.Hin_JIGYOU_CD) '事業所コード
+                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_JUR_HSU_FL).Dan, .Fld(fldId.Hin_JUR_HSU_FL).Retu, PI_MeiJLineNoInput.Hin_JUR_HSU_FL)
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_KOUSYU_CD).Dan, .Fld(fldId.Hin_KOUSYU_CD).Retu, PI_MeiJLineNoInput.Hin_KOUSYU_CD)
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_KEIJOU_CD).Dan, .Fld(fldId.Hin_KEIJOU_CD).Retu, PI_MeiJLineNoInput.Hin_KEIJOU_CD)
+                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Kei_JUR_KEI_FL).Dan, .Fld(fldId.Kei_JUR_KEI_FL).Retu, PI_MeiJLineNoInput.Kei_JUR_KEI_FL)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Kou_HIJYU).Dan, .Fld(fldId.Kou_HIJYU).Retu, PI_MeiJLineNoInput.Kou_HIJYU)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hyo_METUKE).Dan, .Fld(fldId.Hyo_METUKE).Retu, PI_MeiJLineNoInput.Hyo_METUKE)
 
                     '当日在庫管理関連
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FLDNO_LOT_FL).Dan, .Fld(FLDNO_LOT_FL).Retu, PI_MeiJLineNoInput.Hin_LOT_FL)
-                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(FLDNO_ZAIKO_YOUHI).Dan, .Fld(FLDNO_ZAIKO_YOUHI).Retu, PI_MeiJLineNoInput.Hin_ZAIKO_YOUHI)
-                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(FLDNO_GENKA_HOU).Dan, .Fld(FLDNO_GENKA_HOU).Retu, PI_MeiJLineNoInput.Hin_GENKA_HOU)
-                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(FLDNO_SUR_KANRI_KBN).Dan, .Fld(FLDNO_SUR_KANRI_KBN).Retu, PI_MeiJLineNoInput.Hin_SUR_KANRI_KBN)
-                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(FLDNO_KNG_HSU_FL).Dan, .Fld(FLDNO_KNG_HSU_FL).Retu, PI_MeiJLineNoInput.Hin_KNG_HSU_FL)
-                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(FLDNO_YOTEI_SUR_YOUHI).Dan, .Fld(FLDNO_YOTEI_SUR_YOUHI).Retu, PI_MeiJLineNoInput.Hin_YOTEI_SUR_YOUHI)
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FLDNO_YOTEI_SUR).Dan, .Fld(FLDNO_YOTEI_SUR).Retu, PI_MeiJLineNoInput.Hin_YOTEI_SUR)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_LOT_FL).Dan, .Fld(fldId.Hin_LOT_FL).Retu, PI_MeiJLineNoInput.Hin_LOT_FL)
+                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_ZAIKO_YOUHI).Dan, .Fld(fldId.Hin_ZAIKO_YOUHI).Retu, PI_MeiJLineNoInput.Hin_ZAIKO_YOUHI)
+                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_GENKA_HOU).Dan, .Fld(fldId.Hin_GENKA_HOU).Retu, PI_MeiJLineNoInput.Hin_GENKA_HOU)
+                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_SUR_KANRI_KBN).Dan, .Fld(fldId.Hin_SUR_KANRI_KBN).Retu, PI_MeiJLineNoInput.Hin_SUR_KANRI_KBN)
+                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_KNG_HSU_FL).Dan, .Fld(fldId.Hin_KNG_HSU_FL).Retu, PI_MeiJLineNoInput.Hin_KNG_HSU_FL)
+                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_YOTEI_SUR_YOUHI).Dan, .Fld(fldId.Hin_YOTEI_SUR_YOUHI).Retu, PI_MeiJLineNoInput.Hin_YOTEI_SUR_YOUHI)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_YOTEI_SUR).Dan, .Fld(fldId.Hin_YOTEI_SUR).Retu, PI_MeiJLineNoInput.Hin_YOTEI_SUR)
 
                     '*** 品種コード、品種名称
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FLDNO_HIN_SYU_CD).Dan, .Fld(FLDNO_HIN_SYU_CD).Retu, PI_MeiJLineNoInput.HIN_SYU_CD)
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FLDNO_HIN_SYU_RM).Dan, .Fld(FLDNO_HIN_SYU_RM).Retu, PI_MeiJLineNoInput.HIN_SYU_RM)
-                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(FLDNO_HIN_SYU_BNR).Dan, .Fld(FLDNO_HIN_SYU_BNR).Retu, PI_MeiJLineNoInput.HIN_SYU_BNR)
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_CD).Dan, .Fld(fldId.HIN_SYU_CD).Retu, PI_MeiJLineNoInput.HIN_SYU_CD)
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_RM).Dan, .Fld(fldId.HIN_SYU_RM).Retu, PI_MeiJLineNoInput.HIN_SYU_RM)
+                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu, PI_MeiJLineNoInput.HIN_SYU_BNR)
 
 
                     '**************************
                     '* 『数量』＆『重量』
                     '**************************
                     '（単位）数量名称
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FLDNO_SUR_TANI_NM).Dan, .Fld(FLDNO_SUR_TANI_NM).Retu, PI_MeiJLineNoInput.SUR_TANI_NM)
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SUR_TANI_NM).Dan, .Fld(fldId.SUR_TANI_NM).Retu, PI_MeiJLineNoInput.SUR_TANI_NM)
                     '単価区分
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FLDNO_G_TANKA_KBN).Dan, .Fld(FLDNO_G_TANKA_KBN).Retu, PI_MeiJLineNoInput.G_TANKA_KBN)
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.G_TANKA_KBN).Dan, .Fld(fldId.G_TANKA_KBN).Retu, PI_MeiJLineNoInput.G_TANKA_KBN)
                     '単価区分
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FLDNO_TANKA_KBN).Dan, .Fld(FLDNO_TANKA_KBN).Retu, PI_MeiJLineNoInput.TANKA_KBN)
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA_KBN).Dan, .Fld(fldId.TANKA_KBN).Retu, PI_MeiJLineNoInput.TANKA_KBN)
 
                     '**************************
                     '*　"付記"
                     '**************************
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FLDNO_BIKOU).Dan, .Fld(FLDNO_BIKOU).Retu, PI_MeiJLineNoInput.BIKOU)
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.BIKOU).Dan, .Fld(fldId.BIKOU).Retu, PI_MeiJLineNoInput.BIKOU)
 
                     '**************************
                     '*　"仕入先"
                     '**************************
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FLDNO_SIRSK_CD).Dan, .Fld(FLDNO_SIRSK_CD).Retu, PI_MeiJLineNoInput.SIRSK_CD)
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FLDNO_SIRSK_RM).Dan, .Fld(FLDNO_SIRSK_RM).Retu, PI_MeiJLineNoInput.SIRSK_RM)
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SIRSK_CD).Dan, .Fld(fldId.SIRSK_CD).Retu, PI_MeiJLineNoInput.SIRSK_CD)
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SIRSK_RM).Dan, .Fld(fldId.SIRSK_RM).Retu, PI_MeiJLineNoInput.SIRSK_RM)
 
                     '**************************
                     '*「直送」
                     '**************************
-                    SpdComm.SetCellValue_Boolean(spd1_Main, PI_FirstRow + .Fld(FLDNO_CHK_CHOKUSO).Dan, .Fld(FLDNO_CHK_CHOKUSO).Retu, (PI_MeiJLineNoInput.CHOKUSO_FL) <> 0)
+                    SpdComm.SetCellValue_Boolean(spd1_Main, PI_FirstRow + .Fld(fldId.CHOKUSO_FL).Dan, .Fld(fldId.CHOKUSO_FL).Retu, (PI_MeiJLineNoInput.CHOKUSO_FL) <> 0)
 
                     '**************************
                     '*　"端尺区分"
                     '**************************
-                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(FLDNO_TAN_KBN).Dan, .Fld(FLDNO_TAN_KBN).Retu, PI_MeiJLineNoInput.CUT_KBN)
+                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.CUT_KBN).Dan, .Fld(fldId.CUT_KBN).Retu, PI_MeiJLineNoInput.CUT_KBN)
                     '単位重量
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FLDNO_TANI_JUR).Dan, .Fld(FLDNO_TANI_JUR).Retu, PI_MeiJLineNoInput.TANI_JUR)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TANI_JUR).Dan, .Fld(fldId.TANI_JUR).Retu, PI_MeiJLineNoInput.TANI_JUR)
 
                     '**************************
                     '* 『消費税率』
                     '**************************
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FLDNO_KAZEI_CD).Dan, .Fld(FLDNO_KAZEI_CD).Retu, PI_MeiJLineNoInput.KAZEI_CD)
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FLDNO_KAZEI_RM).Dan, .Fld(FLDNO_KAZEI_RM).Retu, PI_MeiJLineNoInput.KAZEI_RM)
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.KAZEI_CD).Dan, .Fld(fldId.KAZEI_CD).Retu, PI_MeiJLineNoInput.KAZEI_CD)
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.KAZEI_RM).Dan, .Fld(fldId.KAZEI_RM).Retu, PI_MeiJLineNoInput.KAZEI_RM)
 
                     '------消費税率
-                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(FLDNO_ZEI_RITSU).Dan, .Fld(FLDNO_ZEI_RITSU).Retu, WW_Zeiritsu)
+                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.ZEIRIT).Dan, .Fld(fldId.ZEIRIT).Retu, WW_Zeiritsu)
 
                     '出荷数--- 2014.03.18
-                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(FLDNO_SYUKKA_SUR).Dan, .Fld(FLDNO_SYUKKA_SUR).Retu, PI_MeiJLineNoInput.SyukkaCnt)
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FLDNO_SYUKKA_INSU).Dan, .Fld(FLDNO_SYUKKA_INSU).Retu, PI_MeiJLineNoInput.SyukkaInsu)
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FLDNO_SYUKKA_JYU).Dan, .Fld(FLDNO_SYUKKA_JYU).Retu, PI_MeiJLineNoInput.SyukkaJur)
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FLDNO_SYUKKA_NAGASA).Dan, .Fld(FLDNO_SYUKKA_NAGASA).Retu, PI_MeiJLineNoInput.SyukkaNagasa)
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FLDNO_SYUKKA_KIN).Dan, .Fld(FLDNO_SYUKKA_KIN).Retu, PI_MeiJLineNoInput.SyukkaKin)
+                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.SyukkaCnt_Other).Dan, .Fld(fldId.SyukkaCnt_Other).Retu, PI_MeiJLineNoInput.SyukkaCnt)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SyukkaInsu_Other).Dan, .Fld(fldId.SyukkaInsu_Other).Retu, PI_MeiJLineNoInput.SyukkaInsu)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SyukkaJur_Other).Dan, .Fld(fldId.SyukkaJur_Other).Retu, PI_MeiJLineNoInput.SyukkaJur)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SyukkaNagasa_Other).Dan, .Fld(fldId.SyukkaNagasa_Other).Retu, PI_MeiJLineNoInput.SyukkaNagasa)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SyukkaKin_Other).Dan, .Fld(fldId.SyukkaKin_Other).Retu, PI_MeiJLineNoInput.SyukkaKin)
 
                     '当転検在庫単価計算用
                     '　ロット単価
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(62).Dan, .Fld(62).Retu, PI_MeiJLineNoInput.INSU)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(63).Dan, .Fld(63).Retu, PI_MeiJLineNoInput.JUR)
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FLDNO_JYU_NAGASA).Dan, .Fld(FLDNO_JYU_NAGASA).Retu, PI_MeiJLineNoInput.JYU_NAGASA)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.JyuNagasa).Dan, .Fld(fldId.JyuNagasa).Retu, PI_MeiJLineNoInput.JYU_NAGASA)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(65).Dan, .Fld(65).Retu, PI_MeiJLineNoInput.KIN)
 
                     '請求書用数量単価計算
@@ -741,8 +741,8 @@ Partial Public Class FRM_D11_001
                         WW_Sur_LotTnk = PI_MeiJLineNoInput.Hin_SUR_HGEN_TNK_NUKI
                         WW_Jur_LotTnk = PI_MeiJLineNoInput.Hin_JUR_HGEN_TNK_NUKI
                     End If
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FLDNO_SUR_HGENTANKA).Dan, .Fld(FLDNO_SUR_HGENTANKA).Retu, WW_Sur_LotTnk)
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FLDNO_JUR_HGENTANKA).Dan, .Fld(FLDNO_JUR_HGENTANKA).Retu, WW_Jur_LotTnk)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SurGenTnk_Standard).Dan, .Fld(fldId.SurGenTnk_Standard).Retu, WW_Sur_LotTnk)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.JurGenTnk_Standard).Dan, .Fld(fldId.JurGenTnk_Standard).Retu, WW_Jur_LotTnk)
 
                     '□在庫単価
                     '----------------------
@@ -755,22 +755,22 @@ Partial Public Class FRM_D11_001
                         WW_Sur_ZaiTnk = PI_MeiJLineNoInput.Hin_SUR_ZAI_TNK
                         WW_Jur_ZaiTnk = PI_MeiJLineNoInput.Hin_JUR_ZAI_TNK
                     End If
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FLDNO_SUR_ZAI_TNK).Dan, .Fld(FLDNO_SUR_ZAI_TNK).Retu, WW_Sur_ZaiTnk)
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FLDNO_JUR_ZAI_TNK).Dan, .Fld(FLDNO_JUR_ZAI_TNK).Retu, WW_Jur_ZaiTnk)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SurZaikoTnk).Dan, .Fld(fldId.SurZaikoTnk).Retu, WW_Sur_ZaiTnk)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.JurZaikoTnk).Dan, .Fld(fldId.JurZaikoTnk).Retu, WW_Jur_ZaiTnk)
 
 
                     '数量
                     WW_SUR = PI_MeiJLineNoInput.INSU - PI_MeiJLineNoInput.SyukkaInsu
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FLDNO_INSU).Dan, .Fld(FLDNO_INSU).Retu, WW_SUR)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.INSU).Dan, .Fld(fldId.INSU).Retu, WW_SUR)
 
                     ' The weight remainder follows the same rule as the quantity remainder, for
                     ' example JUR 50.5 less SyukkaJur 20.5 gives 30.
                     WW_JUR = PI_MeiJLineNoInput.JUR - PI_MeiJLineNoInput.SyukkaJur
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FLDNO_JUR).Dan, .Fld(FLDNO_JUR).Retu, WW_JUR)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.JUR).Dan, .Fld(fldId.JUR).Retu, WW_JUR)
 
                     '売上長さ（数量単価計算用）
                     WW_NAGASA = PI_MeiJLineNoInput.JYU_NAGASA - PI_MeiJLineNoInput.SyukkaNagasa
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FLDNO_URI_NAGASA).Dan, .Fld(FLDNO_URI_NAGASA).Retu, WW_NAGASA)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.URI_NAGASA).Dan, .Fld(fldId.URI_NAGASA).Retu, WW_NAGASA)
 
                     '------------------------------------
                     '単価　＆　金額　＆　原単価　＆　原価
@@ -782,7 +782,7 @@ Partial Public Class FRM_D11_001
                     End If
 
                     '数量
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FLDNO_SURYOU).Dan, .Fld(FLDNO_SURYOU).Retu, WW_SURYOU)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu, WW_SURYOU)
 
                     '販売区分、仕入区分　= 510／520／511／521のいずれかの時
                     Select Case WW_DenkuCd
@@ -797,7 +797,7 @@ Partial Public Class FRM_D11_001
                                 ' price comes straight from the cost method.
                                 Select Case PI_MeiJLineNoInput.Hin_GENKA_HOU
 
-                                    Case genmGenkaHou.Shoki     'データ起用
+                                    Case genmGenkaHou.StandardCost     'データ起用
                                         '----------------------
                                         '数量単価呼出 20200818
                                         '----------------------
@@ -824,9 +824,9 @@ Partial Public Class FRM_D11_001
                             WW_GENTANKA = 0
                     End Select
 
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FLDNO_GEN_TANKA).Dan, .Fld(FLDNO_GEN_TANKA).Retu, WW_GENTANKA)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu, WW_GENTANKA)
                     WW_TANKA = PI_MeiJLineNoInput.TANKA
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FLDNO_TANKA).Dan, .Fld(FLDNO_TANKA).Retu, WW_TANKA)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu, WW_TANKA)
 
                     ' With no shipments the order line's own GENKA is kept as it is. Once anything
                     ' has shipped, cost is recomputed from the remaining quantity, whereas the cut
@@ -841,7 +841,7 @@ Partial Public Class FRM_D11_001
                         End If
 
                     End If
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FLDNO_GENKA).Dan, .Fld(FLDNO_GENKA).Retu, WW_GENKA)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, WW_GENKA)
 
                     '金額を計算し直す
                     If PI_MeiJLineNoInput.SyukkaCnt = 0 Then
@@ -864,7 +864,7 @@ Partial Public Class FRM_D11_001
                         End If
                     End If
 
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FLDNO_KINGAKU).Dan, .Fld(FLDNO_KINGAKU).Retu, WW_KingakuTemp)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu, WW_KingakuTemp)
 
                     '金額集計
                     SpdInput_On_Kin(PI_FirstRow, False)
@@ -880,8 +880,8 @@ Partial Public Class FRM_D11_001
                 If WW_NewRowFlg = True Then
                     ' 新規に１段追加
                     If m_GamenKyoka.RowDel = True Then
-                        spd1_Main.Cells(PI_FirstRow + .Fld(FLDNO_NO).Dan, .Fld(FLDNO_NO).Retu).Locked = False
-                        SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FLDNO_NO).Dan, .Fld(FLDNO_NO).Retu, True)
+                        spd1_Main.Cells(PI_FirstRow + .Fld(fldId.JYU_NO).Dan, .Fld(fldId.JYU_NO).Retu).Locked = False
+                        SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.JYU_NO).Dan, .Fld(fldId.JYU_NO).Retu, True)
                     End If
                     ' The new block is added at the current row count, so it lands after any
                     ' blocks inserted for extra cut records.

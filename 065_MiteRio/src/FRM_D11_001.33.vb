@@ -41,13 +41,13 @@ Partial Public Class FRM_D11_001
                 Dim WW_CutKbn As FKDef.genmCutTnkKbn
                 ' The slip type is read from the 板取情報 cell of this line. It picks the sign factors
                 ' from m_DenkuUri and decides later which prices are filled.
-                WW_Denku = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(gColNo_板取情報).Dan, .Fld(gColNo_板取情報).Retu)
+                WW_Denku = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
                 WW_DenkuIdx = FK07.FK07_GetDenkuIdx(m_DenkuUri, WW_Denku)
                 ' Quantity and weight are read before any cell of the line is overwritten. The
                 ' sign is reapplied to the quantity, and the weight goes into the weight
                 ' calculation.
-                WW_SuVal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_数量).Dan, .Fld(gColNo_数量).Retu)
-                WW_Jur = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_重量).Dan, .Fld(gColNo_重量).Retu)
+                WW_SuVal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)
+                WW_Jur = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.JUR).Dan, .Fld(fldId.JUR).Retu)
 
                 '課税区分を退避（課税・非課税処理の判断のため）
                 WW_Kazei = Trim(PI_HinStruct.KAZEI_URICD)
@@ -57,36 +57,36 @@ Partial Public Class FRM_D11_001
 
                 ' The cut price kind is read from the grid, not the product record. When it is
                 ' CutOnly, the sale price forced later is 0.
-                WW_CutKbn = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(gColNo_カット単価区分).Dan, .Fld(gColNo_カット単価区分).Retu)
+                WW_CutKbn = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.CUT_KBN).Dan, .Fld(fldId.CUT_KBN).Retu)
 
                 '入力伝票摘要１
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_伝摘要１).Dan, .Fld(gColNo_伝摘要１).Retu, PI_HinStruct.SUNPOU_1)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SUNPOU_1).Dan, .Fld(fldId.SUNPOU_1).Retu, PI_HinStruct.SUNPOU_1)
                 '入力伝票摘要２
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_伝摘要２).Dan, .Fld(gColNo_伝摘要２).Retu, PI_HinStruct.SUNPOU_2)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SUNPOU_2).Dan, .Fld(fldId.SUNPOU_2).Retu, PI_HinStruct.SUNPOU_2)
                 '入力伝票摘要３
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_伝摘要３).Dan, .Fld(gColNo_伝摘要３).Retu, PI_HinStruct.SUNPOU_3)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SUNPOU_3).Dan, .Fld(fldId.SUNPOU_3).Retu, PI_HinStruct.SUNPOU_3)
                 '入力伝票摘要４
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_伝摘要４).Dan, .Fld(gColNo_伝摘要４).Retu, PI_HinStruct.SUNPOU_4)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_伝摘要1数量).Dan, .Fld(gColNo_伝摘要1数量).Retu, 0)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_伝摘要2数量).Dan, .Fld(gColNo_伝摘要2数量).Retu, 0)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_出荷単価).Dan, .Fld(gColNo_出荷単価).Retu, 0)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_在庫単価).Dan, .Fld(gColNo_在庫単価).Retu, 0)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_時価単価).Dan, .Fld(gColNo_時価単価).Retu, 0)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_数量計算原価単価).Dan, .Fld(gColNo_数量計算原価単価).Retu, 0)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_重量計算原価単価).Dan, .Fld(gColNo_重量計算原価単価).Retu, 0)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_伝摘要4数量).Dan, .Fld(gColNo_伝摘要4数量).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SUNPOU_4).Dan, .Fld(fldId.SUNPOU_4).Retu, PI_HinStruct.SUNPOU_4)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KOUSA_1_P).Dan, .Fld(fldId.KOUSA_1_P).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KOUSA_2_P).Dan, .Fld(fldId.KOUSA_2_P).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SYUKKA_TNK).Dan, .Fld(fldId.SYUKKA_TNK).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.ZAIKO_TNK).Dan, .Fld(fldId.ZAIKO_TNK).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.JIKA_TNK).Dan, .Fld(fldId.JIKA_TNK).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SUR_GENKA_TNK).Dan, .Fld(fldId.SUR_GENKA_TNK).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.JUR_GENKA_TNK).Dan, .Fld(fldId.JUR_GENKA_TNK).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KOUSA_4_P).Dan, .Fld(fldId.KOUSA_4_P).Retu, 0)
 
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(gColNo_品名).Dan, .Fld(gColNo_品名).Retu, Trim(PI_HinStruct.HIN_NM))
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(gColNo_規格).Dan, .Fld(gColNo_規格).Retu, Trim(PI_HinStruct.HIN_NM2))
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu, Trim(PI_HinStruct.HIN_NM))
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.KIKAKU).Dan, .Fld(fldId.KIKAKU).Retu, Trim(PI_HinStruct.HIN_NM2))
 
                 ' The warehouse is cleared only when warehouse use is enabled. The 510-series
                 ' branch may refill it from the staff record.
                 If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(gColNo_倉庫).Dan, .Fld(gColNo_倉庫).Retu, "")
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(gColNo_倉庫名).Dan, .Fld(gColNo_倉庫名).Retu, "")
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_CD).Dan, .Fld(fldId.SOUKO_CD).Retu, "")
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, "")
                 End If
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(gColNo_入数).Dan, .Fld(gColNo_入数).Retu, "")   '入数
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(gColNo_端数).Dan, .Fld(gColNo_端数).Retu, "")   '端数
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.INSU).Dan, .Fld(fldId.INSU).Retu, "")   '入数
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HASU).Dan, .Fld(fldId.HASU).Retu, "")   '端数
 
                 '数量のため行レートを掛ける（数量）
                 WW_SuVal = Math.Abs(WW_SuVal) * m_DenkuUri(WW_DenkuIdx).SUR_FUGO
@@ -94,70 +94,70 @@ Partial Public Class FRM_D11_001
                 ' The stored quantity is the absolute entered value times the slip type's quantity
                 ' sign, so the typed sign is ignored. For example, an entry of -3 with SUR_FUGO 1
                 ' is stored as 3, and with SUR_FUGO -1 as -3.
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_数量).Dan, .Fld(gColNo_数量).Retu, WW_SuVal)   '数量
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu, WW_SuVal)   '数量
 
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(gColNo_単位).Dan, .Fld(gColNo_単位).Retu, Trim(PI_HinStruct.SUR_TANI_NM))
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SUR_TANI_NM).Dan, .Fld(fldId.SUR_TANI_NM).Retu, Trim(PI_HinStruct.SUR_TANI_NM))
 
 
                 '単位重量セット
                 AutoCalc_TaniJur(PI_HinStruct.SUNPOU_1, PI_HinStruct.SUNPOU_2, PI_HinStruct.SUNPOU_3, PI_HinStruct.SUNPOU_4, PI_HinStruct.HIJYU, PI_HinStruct.METUKE, 0, PI_HinStruct.JUR_KEI_FL, PI_HinStruct.LOT_FL, PI_HinStruct.TANI_JUR)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_単位重量).Dan, .Fld(gColNo_単位重量).Retu, PI_HinStruct.TANI_JUR)   '単位重量
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TANI_JUR).Dan, .Fld(fldId.TANI_JUR).Retu, PI_HinStruct.TANI_JUR)   '単位重量
                 ' The weight is computed from the quantity after the slip sign has been applied.
                 AutoCalc_Jur(PI_HinStruct.JUR_KEI_FL, WW_JuVal, PI_HinStruct.SUNPOU_4, WW_SuVal, PI_HinStruct.JUR_HSU_FL, WW_Jur)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_重量).Dan, .Fld(gColNo_重量).Retu, WW_Jur)   '重量
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.JUR).Dan, .Fld(fldId.JUR).Retu, WW_Jur)   '重量
                 '重量端数処理
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_標準分量).Dan, .Fld(gColNo_標準分量).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HYOJUN_BUNRYO).Dan, .Fld(fldId.HYOJUN_BUNRYO).Retu, 0)
                 '重量調整量
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_実分量).Dan, .Fld(gColNo_実分量).Retu, 0)                   '実分量
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.JITU_BUNRYO).Dan, .Fld(fldId.JITU_BUNRYO).Retu, 0)                   '実分量
                 '単価区分
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(gColNo_合計情報).Dan, .Fld(gColNo_合計情報).Retu, Trim(PI_HinStruct.G_TANKA_KBN))
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.G_TANKA_KBN).Dan, .Fld(fldId.G_TANKA_KBN).Retu, Trim(PI_HinStruct.G_TANKA_KBN))
                 '入力単価
                 WW_LotVal = 0
                 ' The input price starts at 0. Only slip types 510, 520, 511 and 521 overwrite it
                 ' below.
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_仕入切上単価).Dan, .Fld(gColNo_仕入切上単価).Retu, WW_LotVal)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu, WW_LotVal)
                 '単価区分(受払)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_卸区分単価).Dan, .Fld(gColNo_卸区分単価).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.OROSI_TNK).Dan, .Fld(fldId.OROSI_TNK).Retu, 0)
                 '単価区分
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(gColNo_単価区分).Dan, .Fld(gColNo_単価区分).Retu, Trim(PI_HinStruct.TANKA_KBN))
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA_KBN).Dan, .Fld(fldId.TANKA_KBN).Retu, Trim(PI_HinStruct.TANKA_KBN))
                 '単価数量
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_単価数量).Dan, .Fld(gColNo_単価数量).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KTNK).Dan, .Fld(fldId.KTNK).Retu, 0)
                 '金額
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_単価切下額).Dan, .Fld(gColNo_単価切下額).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TNK_KIRISAGE_GAK).Dan, .Fld(fldId.TNK_KIRISAGE_GAK).Retu, 0)
                 '仕入先CD
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(gColNo_仕入先CD).Dan, .Fld(gColNo_仕入先CD).Retu, Trim(PI_HinStruct.SIRSK_CD))
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(gColNo_仕入先RM).Dan, .Fld(gColNo_仕入先RM).Retu, Trim(PI_HinStruct.SIRSK_RM))
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SIRSK_CD).Dan, .Fld(fldId.SIRSK_CD).Retu, Trim(PI_HinStruct.SIRSK_CD))
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SIRSK_RM).Dan, .Fld(fldId.SIRSK_RM).Retu, Trim(PI_HinStruct.SIRSK_RM))
 
-                SpdComm.SetCellValue_Boolean(spd1_Main, PI_FirstRow + .Fld(gColNo_適用).Dan, .Fld(gColNo_適用).Retu, False)
+                SpdComm.SetCellValue_Boolean(spd1_Main, PI_FirstRow + .Fld(fldId.TEKIYO_FL).Dan, .Fld(fldId.TEKIYO_FL).Retu, False)
 
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(gColNo_品種コード).Dan, .Fld(gColNo_品種コード).Retu, Trim(PI_HinStruct.HIN_SYU_CD_URI))
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_CD).Dan, .Fld(fldId.HIN_SYU_CD).Retu, Trim(PI_HinStruct.HIN_SYU_CD_URI))
                 WW_HinsyuIdx = FK07.FK07_GetHinsyuIdx(m_Hinsyu, Trim(PI_HinStruct.HIN_SYU_CD_URI))
 
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(gColNo_品種略称).Dan, .Fld(gColNo_品種略称).Retu, m_Hinsyu(WW_HinsyuIdx).HIN_SYU_RM)
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(gColNo_品種分類).Dan, .Fld(gColNo_品種分類).Retu, m_Hinsyu(WW_HinsyuIdx).HIN_SYU_BNR)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_カットサイズ縦).Dan, .Fld(gColNo_カットサイズ縦).Retu, PI_HinStruct.HIJYU)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_カットサイズ横).Dan, .Fld(gColNo_カットサイズ横).Retu, PI_HinStruct.METUKE)
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(gColNo_課税区分).Dan, .Fld(gColNo_課税区分).Retu, WW_Kazei)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_RM).Dan, .Fld(fldId.HIN_SYU_RM).Retu, m_Hinsyu(WW_HinsyuIdx).HIN_SYU_RM)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu, m_Hinsyu(WW_HinsyuIdx).HIN_SYU_BNR)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Kou_HIJYU).Dan, .Fld(fldId.Kou_HIJYU).Retu, PI_HinStruct.HIJYU)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hyo_METUKE).Dan, .Fld(fldId.Hyo_METUKE).Retu, PI_HinStruct.METUKE)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.KAZEI_CD).Dan, .Fld(fldId.KAZEI_CD).Retu, WW_Kazei)
                 WW_KazeiIdx = FK07.FK07_GetKazeiIdx(m_KazeiUri, PI_HinStruct.KAZEI_URICD.Trim)
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(gColNo_課税区分略称).Dan, .Fld(gColNo_課税区分略称).Retu, m_KazeiUri(WW_KazeiIdx).KAZEI_RM)
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(gColNo_課税率).Dan, .Fld(gColNo_課税率).Retu, WW_KazeiRitu)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.KAZEI_RM).Dan, .Fld(fldId.KAZEI_RM).Retu, m_KazeiUri(WW_KazeiIdx).KAZEI_RM)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.ZEIRIT).Dan, .Fld(fldId.ZEIRIT).Retu, WW_KazeiRitu)
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_金額).Dan, .Fld(gColNo_金額).Retu, 0)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_消費税額).Dan, .Fld(gColNo_消費税額).Retu, 0)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_課税対象額).Dan, .Fld(gColNo_課税対象額).Retu, 0)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_非課税額).Dan, .Fld(gColNo_非課税額).Retu, 0)
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(gColNo_事業区分).Dan, .Fld(gColNo_事業区分).Retu, Trim(PI_HinStruct.JIGYOU_CD))
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(gColNo_重量計算方法).Dan, .Fld(gColNo_重量計算方法).Retu, PI_HinStruct.JUR_HSU_FL)
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(gColNo_Lot区分).Dan, .Fld(gColNo_Lot区分).Retu, PI_HinStruct.LOT_FL)
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(gColNo_在庫要否区分).Dan, .Fld(gColNo_在庫要否区分).Retu, PI_HinStruct.ZAIKO_YOUHI)
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(gColNo_原価計算方法).Dan, .Fld(gColNo_原価計算方法).Retu, PI_HinStruct.GENKA_HOU)
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(gColNo_在庫管理区分).Dan, .Fld(gColNo_在庫管理区分).Retu, PI_HinStruct.SUR_KANRI_KBN)
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(gColNo_換算方法).Dan, .Fld(gColNo_換算方法).Retu, PI_HinStruct.KNG_HSU_FL)
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(gColNo_予定数量要否).Dan, .Fld(gColNo_予定数量要否).Retu, PI_HinStruct.YOTEI_SUR_YOUHI)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_予定数量).Dan, .Fld(gColNo_予定数量).Retu, PI_HinStruct.YOTEI_SUR)
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(gColNo_工種).Dan, .Fld(gColNo_工種).Retu, PI_HinStruct.KOUSYU_CD)
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(gColNo_計上区分).Dan, .Fld(gColNo_計上区分).Retu, PI_HinStruct.KEIJOU_CD)
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(gColNo_重量調整区分).Dan, .Fld(gColNo_重量調整区分).Retu, PI_HinStruct.JUR_KEI_FL)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.ZEI).Dan, .Fld(fldId.ZEI).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KAZEI_TAISYO_GAK).Dan, .Fld(fldId.KAZEI_TAISYO_GAK).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HIKAZEI_GAK).Dan, .Fld(fldId.HIKAZEI_GAK).Retu, 0)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_JIGYOU_CD).Dan, .Fld(fldId.Hin_JIGYOU_CD).Retu, Trim(PI_HinStruct.JIGYOU_CD))
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_JUR_HSU_FL).Dan, .Fld(fldId.Hin_JUR_HSU_FL).Retu, PI_HinStruct.JUR_HSU_FL)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_LOT_FL).Dan, .Fld(fldId.Hin_LOT_FL).Retu, PI_HinStruct.LOT_FL)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_ZAIKO_YOUHI).Dan, .Fld(fldId.Hin_ZAIKO_YOUHI).Retu, PI_HinStruct.ZAIKO_YOUHI)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_GENKA_HOU).Dan, .Fld(fldId.Hin_GENKA_HOU).Retu, PI_HinStruct.GENKA_HOU)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_SUR_KANRI_KBN).Dan, .Fld(fldId.Hin_SUR_KANRI_KBN).Retu, PI_HinStruct.SUR_KANRI_KBN)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_KNG_HSU_FL).Dan, .Fld(fldId.Hin_KNG_HSU_FL).Retu, PI_HinStruct.KNG_HSU_FL)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_YOTEI_SUR_YOUHI).Dan, .Fld(fldId.Hin_YOTEI_SUR_YOUHI).Retu, PI_HinStruct.YOTEI_SUR_YOUHI)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_YOTEI_SUR).Dan, .Fld(fldId.Hin_YOTEI_SUR).Retu, PI_HinStruct.YOTEI_SUR)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_KOUSYU_CD).Dan, .Fld(fldId.Hin_KOUSYU_CD).Retu, PI_HinStruct.KOUSYU_CD)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_KEIJOU_CD).Dan, .Fld(fldId.Hin_KEIJOU_CD).Retu, PI_HinStruct.KEIJOU_CD)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Kei_JUR_KEI_FL).Dan, .Fld(fldId.Kei_JUR_KEI_FL).Retu, PI_HinStruct.JUR_KEI_FL)
 
                 '元単価数量計算用の単価
                 If m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.DenUti Then
@@ -171,8 +171,8 @@ Partial Public Class FRM_D11_001
                     WW_GenTank_J = PI_HinStruct.JUR_HGEN_TNK_NUKI
                 End If
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_数量計算基本単価).Dan, .Fld(gColNo_数量計算基本単価).Retu, WW_GenTank_S)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_重量計算基本単価).Dan, .Fld(gColNo_重量計算基本単価).Retu, WW_GenTank_J)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SurGenTnk_Standard).Dan, .Fld(fldId.SurGenTnk_Standard).Retu, WW_GenTank_S)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.JurGenTnk_Standard).Dan, .Fld(fldId.JurGenTnk_Standard).Retu, WW_GenTank_J)
 
                 '画面上には、税抜きの単価を表示する
                 If m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.DenUti Then
@@ -185,8 +185,8 @@ Partial Public Class FRM_D11_001
                     WW_STank = PI_HinStruct.JUR_ZAIKO_TNK
                 End If
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_数量在庫単価).Dan, .Fld(gColNo_数量在庫単価).Retu, WW_ZTank)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_重量在庫単価).Dan, .Fld(gColNo_重量在庫単価).Retu, WW_STank)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SurZaikoTnk).Dan, .Fld(fldId.SurZaikoTnk).Retu, WW_ZTank)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.JurZaikoTnk).Dan, .Fld(fldId.JurZaikoTnk).Retu, WW_STank)
 
                 ' Only these four codes fill the warehouse, the input price and the 単価数量 price.
                 ' The 512-series codes, and any other code, leave them as zeroed above.
@@ -195,14 +195,14 @@ Partial Public Class FRM_D11_001
                     Case "510", "520", "511", "521"
                         '出荷元改正対策　新倉庫対応
                         If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
-                            If PI_HinStruct.ZAIKO_YOUHI = FKDef.genmZaikoYouhiKbn.Youhi Then
-                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(gColNo_倉庫).Dan, .Fld(gColNo_倉庫).Retu, m_Tanto.SOUKO_CD)
-                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(gColNo_倉庫名).Dan, .Fld(gColNo_倉庫名).Retu, m_Tanto.SOUKO_RM)
+                            If PI_HinStruct.ZAIKO_YOUHI = FKDef.genmZaikoYouhi.Need Then
+                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_CD).Dan, .Fld(fldId.SOUKO_CD).Retu, m_Tanto.SOUKO_CD)
+                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, m_Tanto.SOUKO_RM)
                             End If
                         End If
 
                         '原価計算方法が「平均」
-                        If PI_HinStruct.GENKA_HOU = FKDef.genmGenkaHou.Heikin Then
+                        If PI_HinStruct.GENKA_HOU = FKDef.genmGenkaHou.SoukoMovingAvg Then
                             '単価区分が「受払区分」
                             If PI_HinStruct.G_TANKA_KBN = "K" Then
                                 ' Average cost takes the base (cost) prices, and any other cost
@@ -231,7 +231,7 @@ Partial Public Class FRM_D11_001
                             WW_UTank = 0
                         End If
 
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_仕入切上単価).Dan, .Fld(gColNo_仕入切上単価).Retu, WW_UTank)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu, WW_UTank)
 
                         '入力単価（出荷単価）の時価単価がマスタに無かった場合の処理
                         Call FK08.GetUriTnk(m_FK08UriTnkArg, txtNounyuCd.Text, PI_HinStruct.HIN_CD, PI_HinStruct.SUNPOU_1, PI_HinStruct.SUNPOU_2, PI_HinStruct.SUNPOU_4, PI_HinStruct.TANKA_KBN, PI_HinStruct.KOUSYU_CD, PI_HinStruct.KEIJOU_CD, txtDenYmd.Text.Trim, WW_SuVal, WW_Jur, WW_CutKbn, WW_KTank, FK08.FK08GetUriTnk_SorceTable.None, PI_HinStruct.KAKERITU_YOUHI)
@@ -245,7 +245,7 @@ Partial Public Class FRM_D11_001
                         ' example, 1200 with TANKA_FUGO -1 gives -1200.
                         WW_KTank = Math.Abs(WW_KTank) * m_DenkuUri(WW_DenkuIdx).TANKA_FUGO
 
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(gColNo_単価数量).Dan, .Fld(gColNo_単価数量).Retu, WW_KTank)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KTNK).Dan, .Fld(fldId.KTNK).Retu, WW_KTank)
 
                     Case "512", "522", "513", "523"
 

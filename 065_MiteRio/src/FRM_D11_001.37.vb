@@ -188,7 +188,7 @@ Partial Public Class FRM_D11_001
 
                 Else
                     '伝票原価方法
-                    If WW_GenkaHou = FKDef.genmGenkaHou.Fix Then
+                    If WW_GenkaHou = FKDef.genmGenkaHou.StandardCost Then
                         ' Fix takes the cost from Fld(73) or Fld(74); any other method takes it
                         ' from the customer columns Fld(75) or Fld(76). "K" picks the amount
                         ' column and anything else picks the unit column. Either result is written

@@ -119,7 +119,7 @@ Partial Public Class FRM_D11_001
 
                             ' A customer with no tax processing can only take credit sales, so the
                             ' cash button is hidden and disabled.
-                            If m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.Non Then
+                            If m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.Nasi Then
                                 '消費税処理区分がNoneならば、CashRadioButtonを使用不可にする
                                 With Me.radGenkakeFl_Cash
                                     .Enabled = False
@@ -372,7 +372,7 @@ Partial Public Class FRM_D11_001
                     For ii As Integer = 0 To g_TotalByZeirit.Count - 1
                         ' When the tax type is Non, ZEI is summed per rate. Otherwise IKKATUZEI is
                         ' used. ZEIOFF is added in both cases.
-                        If m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.Non Then
+                        If m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.Nasi Then
                             '売掛残高　加算　売上データ
                             SaikenInfo.UrikkZan = _
                                 SaikenInfo.UrikkZan + _
@@ -402,8 +402,8 @@ Partial Public Class FRM_D11_001
 
                     '金額クリア
                     cJyutyu = 0
-                    bGenkake = SpdComm.GetCellValue_Boolean(spd1_Main, jj + m_SpdInfo.Fld(FRM_D11_001.C_COL.GENKAKE_FL).Dan, m_SpdInfo.Fld(FRM_D11_001.C_COL.GENKAKE_FL).Retu)
-                    nDataNo = SpdComm.GetCellValue_Integer(spd1_Main, jj + m_SpdInfo.Fld(FRM_D11_001.C_COL.DATA_NO).Dan, m_SpdInfo.Fld(FRM_D11_001.C_COL.DATA_NO).Retu)
+                    bGenkake = SpdComm.GetCellValue_Boolean(spd1_Main, jj + m_SpdInfo.Fld(fldId.GENKAKE_FL).Dan, m_SpdInfo.Fld(fldId.GENKAKE_FL).Retu)
+                    nDataNo = SpdComm.GetCellValue_Integer(spd1_Main, jj + m_SpdInfo.Fld(fldId.JDATA_NO).Dan, m_SpdInfo.Fld(fldId.JDATA_NO).Retu)
                     ' Only rows with the GENKAKE flag off and a nonzero DATA_NO are taken. Their
                     ' SIKIN plus TESURYO amount is subtracted from JyuZan once per record, because
                     ' cJyutyu is reset each pass.
@@ -411,8 +411,8 @@ Partial Public Class FRM_D11_001
                         '現掛データ
                         '消込済み受注金額
                         cJyutyu = cJyutyu + _
-                                    SpdComm.GetCellValue_Decimal(spd1_Main, jj + m_SpdInfo.Fld(FRM_D11_001.C_COL.SIKIN_AMOUNT).Dan, m_SpdInfo.Fld(FRM_D11_001.C_COL.SIKIN_AMOUNT).Retu) + _
-                                    SpdComm.GetCellValue_Decimal(spd1_Main, jj + m_SpdInfo.Fld(FRM_D11_001.C_COL.TESURYO_AMOUNT).Dan, m_SpdInfo.Fld(FRM_D11_001.C_COL.TESURYO_AMOUNT).Retu)
+                                    SpdComm.GetCellValue_Decimal(spd1_Main, jj + m_SpdInfo.Fld(fldId.SIKIN_AMOUNT).Dan, m_SpdInfo.Fld(fldId.SIKIN_AMOUNT).Retu) + _
+                                    SpdComm.GetCellValue_Decimal(spd1_Main, jj + m_SpdInfo.Fld(fldId.TESURYO_AMOUNT).Dan, m_SpdInfo.Fld(fldId.TESURYO_AMOUNT).Retu)
                         '売掛残高　控除　受注
                         SaikenInfo.JyuZan = SaikenInfo.JyuZan - cJyutyu
                     End If

@@ -124,7 +124,7 @@ Partial Public Class FRM_D11_001
                         Select Case iStatus
                             Case 15
                                 'この場合エラーメッセージはセットせず正常終了とする。
-                            Case FKDef.enmResult.OK
+                            Case Com01Def.Com01Err.Ok
                                 ' This grows the array by one. For example, after ReDim (0) the
                                 ' length is 1, so the first match makes the length 2 and is stored
                                 ' at index 1.
@@ -465,7 +465,7 @@ Partial Public Class FRM_D11_001
                 iStatus = FK01_CalcKessanYmd(Me.txtDenYmd.Text, .SETL_YMD)
                 ' Status -100 means the slip date is earlier than the oldest registered fiscal
                 ' period. Any other failure returns -255 with PO_ErrMsg left empty.
-                If iStatus <> FKDef.enmResult.OK Then
+                If iStatus <> Com01Def.Com01Err.Ok Then
                     If iStatus = -100 Then
                         PO_ErrMsg = "登録されている販売年度情報の最古の決算期より古い日付を" & ControlChars.NewLine & _
                                     "売上日に入力することはできません。"
@@ -573,7 +573,7 @@ Partial Public Class FRM_D11_001
                 End Select
             End With
 
-            iRtn = FKDef.enmResult.OK
+            iRtn = Com01Def.Com01Err.Ok
 
         Catch ex As Exception
 

@@ -222,25 +222,25 @@ Partial Public Class FRM_D11_001
 
                     '***編集可否の判定・・・
                     '員数
-                    blnEditable_Insu = GetCellState_Editable(spd1_Main, intRowSt + m_SpdInfo.Fld(FLDNO_INSU).Dan, m_SpdInfo.Fld(FLDNO_INSU).Retu)
+                    blnEditable_Insu = GetCellState_Editable(spd1_Main, intRowSt + m_SpdInfo.Fld(fldId.INSU).Dan, m_SpdInfo.Fld(fldId.INSU).Retu)
                     '重量
-                    blnEditable_Jur = GetCellState_Editable(spd1_Main, intRowSt + m_SpdInfo.Fld(FLDNO_JYU).Dan, m_SpdInfo.Fld(FLDNO_JYU).Retu)
+                    blnEditable_Jur = GetCellState_Editable(spd1_Main, intRowSt + m_SpdInfo.Fld(fldId.JUR).Dan, m_SpdInfo.Fld(fldId.JUR).Retu)
                     '延べ長さ
-                    blnEditable_Nagasa = GetCellState_Editable(spd1_Main, intRowSt + m_SpdInfo.Fld(FLDNO_NAGASA).Dan, m_SpdInfo.Fld(FLDNO_NAGASA).Retu)
+                    blnEditable_Nagasa = GetCellState_Editable(spd1_Main, intRowSt + m_SpdInfo.Fld(fldId.URI_NAGASA).Dan, m_SpdInfo.Fld(fldId.URI_NAGASA).Retu)
                     '原単価
-                    blnEditable_Gentanka = GetCellState_Editable(spd1_Main, intRowSt + m_SpdInfo.Fld(FLDNO_GENTANKA).Dan, m_SpdInfo.Fld(FLDNO_GENTANKA).Retu)
+                    blnEditable_Gentanka = GetCellState_Editable(spd1_Main, intRowSt + m_SpdInfo.Fld(fldId.GENTANKA).Dan, m_SpdInfo.Fld(fldId.GENTANKA).Retu)
                     '単価
-                    blnEditable_Tanka2 = GetCellState_Editable(spd1_Main, intRowSt + m_SpdInfo.Fld(FLDNO_TANKA).Dan, m_SpdInfo.Fld(FLDNO_TANKA).Retu)
+                    blnEditable_Tanka2 = GetCellState_Editable(spd1_Main, intRowSt + m_SpdInfo.Fld(fldId.TANKA).Dan, m_SpdInfo.Fld(fldId.TANKA).Retu)
                     '原価
-                    blnEditable_Genka = GetCellState_Editable(spd1_Main, intRowSt + m_SpdInfo.Fld(FLDNO_GENKA).Dan, m_SpdInfo.Fld(FLDNO_GENKA).Retu)
+                    blnEditable_Genka = GetCellState_Editable(spd1_Main, intRowSt + m_SpdInfo.Fld(fldId.GENKA).Dan, m_SpdInfo.Fld(fldId.GENKA).Retu)
                     '金額
-                    blnEditable_Kin2 = GetCellState_Editable(spd1_Main, intRowSt + m_SpdInfo.Fld(FLDNO_KIN).Dan, m_SpdInfo.Fld(FLDNO_KIN).Retu)
+                    blnEditable_Kin2 = GetCellState_Editable(spd1_Main, intRowSt + m_SpdInfo.Fld(fldId.KIN).Dan, m_SpdInfo.Fld(fldId.KIN).Retu)
                     '***・・・編集可否の判定
 
                     '原価フラグチェック
                     '明細の原価フラグが"0"(原価計算区分が指定されていない伝区)以外はヘッダーの原価フラグと一致していること
-                    If m_DenkuUri(intKShIdx).GENKAKE_FL <> genmGenKakeFl.Share AndAlso m_DenkuUri(intKShIdx).GENKAKE_FL <> m_Target.GENKAKE_FL Then
-                        With m_SpdInfo.Fld(FLDNO_DENKU_CD)
+                    If m_DenkuUri(intKShIdx).GENKAKE_FL <> genmGenKakeFl.None AndAlso m_DenkuUri(intKShIdx).GENKAKE_FL <> m_Target.GENKAKE_FL Then
+                        With m_SpdInfo.Fld(fldId.DENKU_CD)
                             PO_ErrRow = intRowSt + .Dan
                             PO_ErrCol = .Retu
                         End With
@@ -253,7 +253,7 @@ Partial Public Class FRM_D11_001
                         Case "510", "511", "512", "513", "520", "521", "522", "523"
                             '売上伝票の場合
                             If Trim(m_UriNew.Bd(intRowIdx).HIN_CD) = "" Then
-                                With m_SpdInfo.Fld(FLDNO_HIN_CD)
+                                With m_SpdInfo.Fld(fldId.HIN_CD)
                                     PO_ErrRow = intRowSt + .Dan
                                     PO_ErrCol = .Retu
                                 End With
@@ -269,7 +269,7 @@ Partial Public Class FRM_D11_001
                         ' whatever message FK02_Search_Hin set.
                         intRtn = FK02_Search_Hin(m_UriNew.Bd(intRowIdx).HIN_CD, False, FK02Siyokbn.SiyoAll, "", "", "", 0, 0, 0, 0, 0, 0, 0)
                         If intRtn <> PROC_SUCCEED Then
-                            With m_SpdInfo.Fld(FLDNO_HIN_CD)
+                            With m_SpdInfo.Fld(fldId.HIN_CD)
                                 PO_ErrRow = intRowSt + .Dan
                                 PO_ErrCol = .Retu
                             End With
@@ -280,9 +280,9 @@ Partial Public Class FRM_D11_001
                             GoTo ErrCheck_2_Exit
                         End If
                         '商品コード入力チェック
-                        If gusrFK02_Hin.SYOKEIHI_FL = FKDef.FK_FLAG_ON Then
+                        If gusrFK02_Hin.SYOKEIHI_FL = 1 Then
                             '商品区分が経費区分の場合、入力はエラー
-                            With m_SpdInfo.Fld(FLDNO_HIN_CD)
+                            With m_SpdInfo.Fld(fldId.HIN_CD)
                                 PO_ErrRow = intRowSt + .Dan
                                 PO_ErrCol = .Retu
                             End With
@@ -296,11 +296,11 @@ Partial Public Class FRM_D11_001
                     If gunyUSE_SOUKO = genmKyokaKbn.Ari AndAlso
                         m_UriNew.Bd(intRowIdx).Hin_ZAIKO_YOUHI = genmZaikoYouhi.Need AndAlso
                         m_UriNew.Bd(intRowIdx).SOUKO_CD.Trim = "" AndAlso
-                        m_UriNew.Bd(intRowIdx).CHOKUSO_FL = FK_FLAG_OFF AndAlso
+                        m_UriNew.Bd(intRowIdx).CHOKUSO_FL = 0 AndAlso
                         m_UriNew.Bd(intRowIdx).CUT_KBN <> genmCutTnkKbn.CutOnly Then
                         Select Case Trim(m_UriNew.Bd(intRowIdx).DENKU_CD)
                             Case "510", "520", "511", "521"
-                                With m_SpdInfo.Fld(FLDNO_ZAIKO_SOUKO_CD)
+                                With m_SpdInfo.Fld(fldId.SOUKO_CD)
                                     PO_ErrRow = intRowSt + .Dan
                                     PO_ErrCol = .Retu
                                 End With
@@ -313,8 +313,8 @@ Partial Public Class FRM_D11_001
                     '2018.07.04 Add Start ロット商品かつ仕入先あり、で直送チェックオフは仕入先クリア
                     If m_UriNew.Bd(intRowIdx).Hin_LOT_FL = genmLotFl.LOT AndAlso
                         m_UriNew.Bd(intRowIdx).SIRSK_CD.Trim <> "" AndAlso
-                        m_UriNew.Bd(intRowIdx).CHOKUSO_FL = FK_FLAG_OFF Then
-                        With m_SpdInfo.Fld(FLDNO_SIRSK_CD)
+                        m_UriNew.Bd(intRowIdx).CHOKUSO_FL = 0 Then
+                        With m_SpdInfo.Fld(fldId.SIRSK_CD)
                             PO_ErrRow = intRowSt + .Dan
                             PO_ErrCol = .Retu
                         End With
@@ -342,7 +342,7 @@ Partial Public Class FRM_D11_001
 
                                         '倉庫が未指定の場合
                                     Else
-                                        With m_SpdInfo.Fld(FLDNO_LOT_NO)
+                                        With m_SpdInfo.Fld(fldId.LOT_NO)
                                             PO_ErrRow = intRowSt + .Dan
                                             PO_ErrCol = .Retu
                                         End With
@@ -351,7 +351,7 @@ Partial Public Class FRM_D11_001
                                     End If
                                 Else
                                     '不要の場合
-                                    With m_SpdInfo.Fld(FLDNO_HIN_CD)
+                                    With m_SpdInfo.Fld(fldId.HIN_CD)
                                         PO_ErrRow = intRowSt + .Dan
                                         PO_ErrCol = .Retu
                                     End With
@@ -385,7 +385,7 @@ Partial Public Class FRM_D11_001
 
                         '課税区分
                         If blnTmpSts = False Then
-                            With m_SpdInfo.Fld(FLDNO_HIN_CD)
+                            With m_SpdInfo.Fld(fldId.HIN_CD)
                                 PO_ErrRow = intRowSt + .Dan
                                 PO_ErrCol = .Retu
                             End With
@@ -416,7 +416,7 @@ Partial Public Class FRM_D11_001
 
                         '売上日より経過しているかを判定
                         If txtDenYmd.Text < strTmpYMD Then
-                            With m_SpdInfo.Fld(FLDNO_ZEI_KBN)
+                            With m_SpdInfo.Fld(fldId.KAZEI_CD)
                                 PO_ErrRow = intRowSt + .Dan
                                 PO_ErrCol = .Retu
                             End With
@@ -427,7 +427,7 @@ Partial Public Class FRM_D11_001
                         '2015.02.27 税関連(ADD) START
                         '課税対象の税区分を、税処理区分：税計算なしの税処理で登録できないよう修正
                         If m_Target.TAX_PROC_FL = genmTaxProcFl.Nasi AndAlso m_UriNew.Bd(intRowIdx).ZEIRIT <> 0 Then
-                            With m_SpdInfo.Fld(FLDNO_ZEI_KBN)
+                            With m_SpdInfo.Fld(fldId.KAZEI_CD)
                                 PO_ErrRow = intRowSt + .Dan
                                 PO_ErrCol = .Retu
                             End With
@@ -442,7 +442,7 @@ Partial Public Class FRM_D11_001
                     '--------------------------------------------------------------
                     If gunyUSE_SOUKO = genmKyokaKbn.Ari AndAlso
                          Trim(m_UriNew.Bd(intRowIdx).SOUKO_CD) <> "" AndAlso
-                         gunyCHECK_ZAIKO <> genmCheck3Type.NoCheck Then
+                         gunyCHECK_ZAIKO <> genmCheck3Type.Nasi Then
                         Select Case Trim(m_UriNew.Bd(intRowIdx).DENKU_CD)
                             Case "510", "520", "511", "521"
 
@@ -459,7 +459,7 @@ Partial Public Class FRM_D11_001
                                     Case ZAIKO_CHECK_NO_DATA, ZAIKO_CHECK_ERR        '該当なし・在庫エラー
                                         If gunyCHECK_ZAIKO = genmCheck3Type.Warning Then
                                             '警告
-                                            With m_SpdInfo.Fld(FLDNO_HIN_CD)
+                                            With m_SpdInfo.Fld(fldId.HIN_CD)
                                                 PO_ErrRow = intRowSt + .Dan
                                                 PO_ErrCol = .Retu
                                             End With
@@ -481,7 +481,7 @@ Partial Public Class FRM_D11_001
                                             End If
                                         Else
                                             '必須
-                                            With m_SpdInfo.Fld(FLDNO_HIN_CD)
+                                            With m_SpdInfo.Fld(fldId.HIN_CD)
                                                 PO_ErrRow = intRowSt + .Dan
                                                 PO_ErrCol = .Retu
                                             End With
@@ -489,7 +489,7 @@ Partial Public Class FRM_D11_001
                                         End If
                                         Exit Select
                                     Case Else
-                                        With m_SpdInfo.Fld(FLDNO_HIN_CD)
+                                        With m_SpdInfo.Fld(fldId.HIN_CD)
                                             PO_ErrRow = intRowSt + .Dan
                                             PO_ErrCol = .Retu
                                         End With
@@ -510,7 +510,7 @@ Partial Public Class FRM_D11_001
                             ' negative values, and "無視" flags any non-zero value. Zero always
                             ' passes "+" and "-". Only cells that are editable on the grid are
                             ' tested, so locked or computed values never raise the prompt.
-                            Case genmDenkuFugo.Mainasu
+                            Case genmFugoHenkan.Minus
                                 '伝区が「-」の場合、通常は「-」で入力する
                                 strFugo = "-"
                                 If blnEditable_Insu = True AndAlso m_UriNew.Bd(intRowIdx).INSU > 0 Then
@@ -523,7 +523,7 @@ Partial Public Class FRM_D11_001
                                     blnCancel = True
                                 End If
 
-                            Case genmDenkuFugo.Plus
+                            Case genmFugoHenkan.Plus
                                 '伝区が「＋」の場合、通常は「＋」で入力する
                                 strFugo = "+"
                                 If blnEditable_Insu = True AndAlso m_UriNew.Bd(intRowIdx).INSU < 0 Then
@@ -551,7 +551,7 @@ Partial Public Class FRM_D11_001
                         End Select
                         '単価
                         Select Case m_DenkuUri(intKShIdx).TANKA_FUGO
-                            Case genmDenkuFugo.Mainasu
+                            Case genmFugoHenkan.Minus
                                 '伝区が「-」の場合、通常は「-」で入力する
                                 strFugo2 = "-"
                                 If blnEditable_Gentanka = True AndAlso m_UriNew.Bd(intRowIdx).GENTANKA > 0 Then
@@ -561,7 +561,7 @@ Partial Public Class FRM_D11_001
                                     blnCancel = True
                                 End If
 
-                            Case genmDenkuFugo.Plus
+                            Case genmFugoHenkan.Plus
                                 '伝区が「＋」の場合、通常は「＋」で入力する
                                 strFugo2 = "+"
                                 If blnEditable_Gentanka = True AndAlso m_UriNew.Bd(intRowIdx).GENTANKA < 0 Then
@@ -582,10 +582,10 @@ Partial Public Class FRM_D11_001
                                 End If
                         End Select
                         '金額
-                        If m_DenkuUri(intKShIdx).SUR_FUGO = genmDenkuFugo.NotCare OrElse m_DenkuUri(intKShIdx).TANKA_FUGO = genmDenkuFugo.NotCare Then
+                        If m_DenkuUri(intKShIdx).SUR_FUGO = genmFugoHenkan.Nasi OrElse m_DenkuUri(intKShIdx).TANKA_FUGO = genmFugoHenkan.Nasi Then
                             '員数、単価のいづれかに「無視」が設定されている場合、金額フラグは設定を優先
                             Select Case m_DenkuUri(intKShIdx).KNG_FUGO
-                                Case genmDenkuFugo.Mainasu
+                                Case genmFugoHenkan.Minus
                                     '伝区が「－」の場合、通常は「－」で入力する
                                     strFugo3 = "-"
                                     If blnEditable_Genka = True AndAlso m_UriNew.Bd(intRowIdx).GENKA > 0 Then
@@ -595,7 +595,7 @@ Partial Public Class FRM_D11_001
                                         blnCancel = True
                                     End If
 
-                                Case genmDenkuFugo.Plus
+                                Case genmFugoHenkan.Plus
                                     '伝区が「＋」の場合、通常は「＋」で入力する
                                     strFugo3 = "+"
                                     If blnEditable_Genka = True AndAlso m_UriNew.Bd(intRowIdx).GENKA < 0 Then
@@ -617,7 +617,7 @@ Partial Public Class FRM_D11_001
                             End Select
                         Else
                             Select Case m_DenkuUri(intKShIdx).KNG_FUGO
-                                Case genmDenkuFugo.Mainasu, genmDenkuFugo.Plus
+                                Case genmFugoHenkan.Minus, genmFugoHenkan.Plus
                                     '伝区が「－」の場合、通常は「－」で入力する
                                     '伝区が「＋」の場合、通常は「＋」で入力する
                                     '員数、単価の符号を掛けた値にあわせる
@@ -655,7 +655,7 @@ Partial Public Class FRM_D11_001
 
                         If blnCancel = True Then
                             '条件不満足
-                            With m_SpdInfo.Fld(FLDNO_DENKU_CD)
+                            With m_SpdInfo.Fld(fldId.DENKU_CD)
                                 PO_ErrRow = intRowSt + .Dan
                                 PO_ErrCol = .Retu
                             End With
@@ -687,10 +687,10 @@ Partial Public Class FRM_D11_001
                         ' Cost above amount is tested only for denku codes 510 and 520. A cost
                         ' equal to the amount passes.
                         Case "510", "520"
-                            If gunyCHECK_GENKAWARE <> genmCheck3Type.NoCheck Then
+                            If gunyCHECK_GENKAWARE <> genmCheck3Type.Nasi Then
                                 If m_UriNew.Bd(intRowIdx).GENKA > m_UriNew.Bd(intRowIdx).KIN Then
                                     If gunyCHECK_GENKAWARE = genmCheck3Type.Warning Then
-                                        With m_SpdInfo.Fld(FLDNO_GENKA)
+                                        With m_SpdInfo.Fld(fldId.GENKA)
                                             PO_ErrRow = intRowSt + .Dan
                                             PO_ErrCol = .Retu
                                         End With
@@ -714,7 +714,7 @@ Partial Public Class FRM_D11_001
                                         End If
                                     Else
                                         '必須
-                                        With m_SpdInfo.Fld(FLDNO_GENKA)
+                                        With m_SpdInfo.Fld(fldId.GENKA)
                                             PO_ErrRow = intRowSt + .Dan
                                             PO_ErrCol = .Retu
                                         End With
@@ -732,7 +732,7 @@ Partial Public Class FRM_D11_001
 
             '明細全体のチェック
             If m_BdTotal.LineCnt = 0 Then
-                With m_SpdInfo.Fld(FLDNO_HIN_CD)
+                With m_SpdInfo.Fld(fldId.HIN_CD)
                     PO_ErrRow = 0 + .Dan
                     PO_ErrCol = .Retu
                 End With
@@ -746,7 +746,7 @@ Partial Public Class FRM_D11_001
             ' A slip holds at most 255 lines. The error points to the denku cell of the last grid
             ' line.
             If m_BdTotal.LineCnt > 255 Then
-                With m_SpdInfo.Fld(FLDNO_DENKU_CD)
+                With m_SpdInfo.Fld(fldId.DENKU_CD)
                     PO_ErrRow = (m_UriNew.Bd.Count - 1) * m_SpdInfo.DanSuu + .Dan
                     PO_ErrCol = .Retu
                 End With
@@ -756,7 +756,7 @@ Partial Public Class FRM_D11_001
 
             '***与信チェック関連***
             If m_Seqsk.YSN_T_DAY.Trim <> "" OrElse m_Seqsk.YSN_R_DAY.Trim <> "" Then
-                If gunyCHECK_YOSINGAKU <> genmCheck3Type.NoCheck AndAlso m_Target.GENKAKE_FL = genmGenKakeFl.Kake Then
+                If gunyCHECK_YOSINGAKU <> genmCheck3Type.Nasi AndAlso m_Target.GENKAKE_FL = genmGenKakeFl.Kake Then
                     '与信限度額の増額操作によって、増額されている場合は登録時のチェックとなる
                     '新規時、得意先末登録時、減産アリ時は抜ける
                     Dim typSaiken As FK20.typFK20Saiken

@@ -79,11 +79,11 @@ Partial Public Class FRM_D11_001
 
             intCalcRet = CalcGenZaiko(PI_SoukoCd, PI_HinCd, PI_Sunpou1, PI_Sunpou2, PI_Sunpou3, PI_Sunpou4, m_KjnDate.ZaikoKjnYmd, typGenZaiko, PO_ErrMsg)
             ' A result of -255 leaves intRetCode at -255 and skips every comparison. Any other
-            ' result that is not C_Complete ends at LABEL_WARN0 and returns 0, so no warning is
+            ' result that is not C_NORMAL ends at LABEL_WARN0 and returns 0, so no warning is
             ' shown.
             If intCalcRet <> -255 Then
 
-                If intCalcRet <> C_Complete Then
+                If intCalcRet <> C_NORMAL Then
                     GoTo LABEL_WARN0
                 End If
 
@@ -448,7 +448,7 @@ LABEL_WARN0:
                     Next
                 End If
             End If
-            intRetCode = C_Complete
+            intRetCode = C_NORMAL
 
         Catch objException As Exception
             Dim st As StackTrace = New StackTrace()
@@ -495,7 +495,7 @@ LABEL_WARN0:
 LOOPEND:
         Next
 
-        ' Success returns 0 here, not C_Complete.
+        ' Success returns 0 here, not C_NORMAL.
         SetDoujiSirInfo = 0
 
     End Function
@@ -571,7 +571,7 @@ LOOPEND:
                 Exit Function
             End If
 
-            Add_DoujiSir_FromJyuMei = C_Complete
+            Add_DoujiSir_FromJyuMei = C_NORMAL
             Exit Function
         End If
 
@@ -596,7 +596,7 @@ LOOPEND:
             m_DoujiSir_Edit(intCnt).SIR_DATA_NO = intSirDataNo
         End If
 
-        Add_DoujiSir_FromJyuMei = C_Complete
+        Add_DoujiSir_FromJyuMei = C_NORMAL
 
     End Function
 
@@ -632,12 +632,12 @@ LOOPEND:
             ''データの取得
             intRetCode = Seek_D31_SIR_HD_2(m_UriNew.Bd(PI_bdIdx).SIR_DATA_NO, PO_ErrMsg)
             Select Case intRetCode
-                Case FK_Logic.genmSeek.SEEK_OK
+                Case Com01Def.Com01Err.Ok
                     GoTo LABEL_SETTEIE
 
                 ' A purchase header that has been deleted is not listed, but this still counts as
                 ' success. Any other lookup result fails with -255.
-                Case FK_Logic.genmSeek.SEEK_NG_DELETED
+                Case Com01Def.Com01Err.Inv
                     GoTo LABEL_END
 
                 Case Else
@@ -656,7 +656,7 @@ LABEL_SETTEIE:
         End If
 
 LABEL_END:
-        Add_DoujiSir_Edit = C_Complete
+        Add_DoujiSir_Edit = C_NORMAL
 
     End Function
 
@@ -698,7 +698,7 @@ LABEL_END:
             End With
         End If
 
-        Add_DoujSir_New = C_Complete
+        Add_DoujSir_New = C_NORMAL
 
     End Function
 #End Region

@@ -471,7 +471,7 @@ exit_function:
         Select Case m_BgKousin.TaskType
 
             Case bgKousinType.DataInsert
-                itmp = m_clsUri.InsertOneDenpyo(m_UriNew, m_BgKousin.MntYmd, True _
+                itmp = m_clsUri.InsertOneDenpyo_D11(m_UriNew, m_BgKousin.MntYmd, True _
                                                     , m_BgKousin.ErrMsg, m_BgKousin.SaiWrnMsg, True)
                 ' -150 and -100 from the slip class are both reported as Warikomi. Every other
                 ' nonzero code is Err.

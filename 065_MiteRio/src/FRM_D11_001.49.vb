@@ -77,13 +77,13 @@ Partial Public Class FRM_D11_001
 
                 ' The search key is taken from the block starting at PI_FirstRow. Each field sits
                 ' at its own Dan offset within that block.
-                FK13_ZAIKO.m_ZaikoInfo.HIN_CD = SpdComm.GetCellValue_String(spd1_Main, (PI_FirstRow + .Fld(FKDef.gecD11FldNo.HIN_CD).Dan), .Fld(FKDef.gecD11FldNo.HIN_CD).Retu)
-                FK13_ZAIKO.m_ZaikoInfo.Soukoinfo.SOUKO_CD = SpdComm.GetCellValue_String(spd1_Main, (PI_FirstRow + .Fld(FKDef.gecD11FldNo.SOUKO_CD).Dan), .Fld(FKDef.gecD11FldNo.SOUKO_CD).Retu)
-                FK13_ZAIKO.m_ZaikoInfo.Soukoinfo.SOUKO_RM = SpdComm.GetCellValue_String(spd1_Main, (PI_FirstRow + .Fld(FKDef.gecD11FldNo.SOUKO_RM).Dan), .Fld(FKDef.gecD11FldNo.SOUKO_RM).Retu)
-                FK13_ZAIKO.m_ZaikoInfo.SUNPOU_1 = SpdComm.GetCellValue_Decimal(spd1_Main, (PI_FirstRow + .Fld(FKDef.gecD11FldNo.SUNPOU_1).Dan), .Fld(FKDef.gecD11FldNo.SUNPOU_1).Retu)
-                FK13_ZAIKO.m_ZaikoInfo.SUNPOU_2 = SpdComm.GetCellValue_Decimal(spd1_Main, (PI_FirstRow + .Fld(FKDef.gecD11FldNo.SUNPOU_2).Dan), .Fld(FKDef.gecD11FldNo.SUNPOU_2).Retu)
-                FK13_ZAIKO.m_ZaikoInfo.SUNPOU_3 = SpdComm.GetCellValue_Decimal(spd1_Main, (PI_FirstRow + .Fld(FKDef.gecD11FldNo.SUNPOU_3).Dan), .Fld(FKDef.gecD11FldNo.SUNPOU_3).Retu)
-                FK13_ZAIKO.m_ZaikoInfo.SUNPOU_4 = SpdComm.GetCellValue_Decimal(spd1_Main, (PI_FirstRow + .Fld(FKDef.gecD11FldNo.SUNPOU_4).Dan), .Fld(FKDef.gecD11FldNo.SUNPOU_4).Retu)
+                FK13_ZAIKO.m_ZaikoInfo.HIN_CD = SpdComm.GetCellValue_String(spd1_Main, (PI_FirstRow + .Fld(fldId.HIN_CD).Dan), .Fld(fldId.HIN_CD).Retu)
+                FK13_ZAIKO.m_ZaikoInfo.Soukoinfo.SOUKO_CD = SpdComm.GetCellValue_String(spd1_Main, (PI_FirstRow + .Fld(fldId.SOUKO_CD).Dan), .Fld(fldId.SOUKO_CD).Retu)
+                FK13_ZAIKO.m_ZaikoInfo.Soukoinfo.SOUKO_RM = SpdComm.GetCellValue_String(spd1_Main, (PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan), .Fld(fldId.SOUKO_RM).Retu)
+                FK13_ZAIKO.m_ZaikoInfo.SUNPOU_1 = SpdComm.GetCellValue_Decimal(spd1_Main, (PI_FirstRow + .Fld(fldId.SUNPOU_1).Dan), .Fld(fldId.SUNPOU_1).Retu)
+                FK13_ZAIKO.m_ZaikoInfo.SUNPOU_2 = SpdComm.GetCellValue_Decimal(spd1_Main, (PI_FirstRow + .Fld(fldId.SUNPOU_2).Dan), .Fld(fldId.SUNPOU_2).Retu)
+                FK13_ZAIKO.m_ZaikoInfo.SUNPOU_3 = SpdComm.GetCellValue_Decimal(spd1_Main, (PI_FirstRow + .Fld(fldId.SUNPOU_3).Dan), .Fld(fldId.SUNPOU_3).Retu)
+                FK13_ZAIKO.m_ZaikoInfo.SUNPOU_4 = SpdComm.GetCellValue_Decimal(spd1_Main, (PI_FirstRow + .Fld(fldId.SUNPOU_4).Dan), .Fld(fldId.SUNPOU_4).Retu)
                 FK13_ZAIKO.m_ZaikoInfo.ZaikoUnderZeroDisp = False
                 ' When this is False, the picker's choice is never written back to the grid, even
                 ' if IsSelected is set.
@@ -119,26 +119,26 @@ Partial Public Class FRM_D11_001
                     ZaikoInfo.Initialize()
 
                     'データ№、行№格納
-                    sn1_data_no = SpdComm.GetCellValue_Integer(spd1_Main, (I + .Fld(FKDef.gecD11FldNo.DATA_NO).Dan), .Fld(FKDef.gecD11FldNo.DATA_NO).Retu)
-                    sn1_mei_seq = SpdComm.GetCellValue_Integer(spd1_Main, (I + .Fld(FKDef.gecD11FldNo.MEI_SEQ).Dan), .Fld(FKDef.gecD11FldNo.MEI_SEQ).Retu)
-                    s_SyukkaFl = SpdComm.GetCellValue_Boolean(spd1_Main, (I + .Fld(FKDef.gecD11FldNo.SYUKKA_FL).Dan), .Fld(FKDef.gecD11FldNo.SYUKKA_FL).Retu)
-                    s_hinmei_kbn = SpdComm.GetCellValue_String(spd1_Main, (I + .Fld(FKDef.gecD11FldNo.hinmei_kbn).Dan), .Fld(FKDef.gecD11FldNo.hinmei_kbn).Retu)
+                    sn1_data_no = SpdComm.GetCellValue_Integer(spd1_Main, (I + .Fld(fldId.URI_DATA_NO).Dan), .Fld(fldId.URI_DATA_NO).Retu)
+                    sn1_mei_seq = SpdComm.GetCellValue_Integer(spd1_Main, (I + .Fld(fldId.MEI_SEQ).Dan), .Fld(fldId.MEI_SEQ).Retu)
+                    s_SyukkaFl = SpdComm.GetCellValue_Boolean(spd1_Main, (I + .Fld(fldId.SYUKKA_FL).Dan), .Fld(fldId.SYUKKA_FL).Retu)
+                    s_hinmei_kbn = SpdComm.GetCellValue_String(spd1_Main, (I + .Fld(fldId.HIN_SYU_CD).Dan), .Fld(fldId.HIN_SYU_CD).Retu)
                     'データの設定
-                    ZaikoInfo.HIN_CD = SpdComm.GetCellValue_String(spd1_Main, (I + .Fld(FKDef.gecD11FldNo.HIN_CD).Dan), .Fld(FKDef.gecD11FldNo.HIN_CD).Retu)
-                    ZaikoInfo.Soukoinfo.SOUKO_CD = SpdComm.GetCellValue_String(spd1_Main, (I + .Fld(FKDef.gecD11FldNo.SOUKO_CD).Dan), .Fld(FKDef.gecD11FldNo.SOUKO_CD).Retu)
-                    ZaikoInfo.Soukoinfo.SOUKO_RM = SpdComm.GetCellValue_String(spd1_Main, (I + .Fld(FKDef.gecD11FldNo.SOUKO_RM).Dan), .Fld(FKDef.gecD11FldNo.SOUKO_RM).Retu)
-                    ZaikoInfo.SUNPOU_1 = SpdComm.GetCellValue_Decimal(spd1_Main, (I + .Fld(FKDef.gecD11FldNo.SUNPOU_1).Dan), .Fld(FKDef.gecD11FldNo.SUNPOU_1).Retu)
-                    ZaikoInfo.SUNPOU_2 = SpdComm.GetCellValue_Decimal(spd1_Main, (I + .Fld(FKDef.gecD11FldNo.SUNPOU_2).Dan), .Fld(FKDef.gecD11FldNo.SUNPOU_2).Retu)
-                    ZaikoInfo.SUNPOU_3 = SpdComm.GetCellValue_Decimal(spd1_Main, (I + .Fld(FKDef.gecD11FldNo.SUNPOU_3).Dan), .Fld(FKDef.gecD11FldNo.SUNPOU_3).Retu)
-                    ZaikoInfo.SUNPOU_4 = SpdComm.GetCellValue_Decimal(spd1_Main, (I + .Fld(FKDef.gecD11FldNo.SUNPOU_4).Dan), .Fld(FKDef.gecD11FldNo.SUNPOU_4).Retu)
+                    ZaikoInfo.HIN_CD = SpdComm.GetCellValue_String(spd1_Main, (I + .Fld(fldId.HIN_CD).Dan), .Fld(fldId.HIN_CD).Retu)
+                    ZaikoInfo.Soukoinfo.SOUKO_CD = SpdComm.GetCellValue_String(spd1_Main, (I + .Fld(fldId.SOUKO_CD).Dan), .Fld(fldId.SOUKO_CD).Retu)
+                    ZaikoInfo.Soukoinfo.SOUKO_RM = SpdComm.GetCellValue_String(spd1_Main, (I + .Fld(fldId.SOUKO_RM).Dan), .Fld(fldId.SOUKO_RM).Retu)
+                    ZaikoInfo.SUNPOU_1 = SpdComm.GetCellValue_Decimal(spd1_Main, (I + .Fld(fldId.SUNPOU_1).Dan), .Fld(fldId.SUNPOU_1).Retu)
+                    ZaikoInfo.SUNPOU_2 = SpdComm.GetCellValue_Decimal(spd1_Main, (I + .Fld(fldId.SUNPOU_2).Dan), .Fld(fldId.SUNPOU_2).Retu)
+                    ZaikoInfo.SUNPOU_3 = SpdComm.GetCellValue_Decimal(spd1_Main, (I + .Fld(fldId.SUNPOU_3).Dan), .Fld(fldId.SUNPOU_3).Retu)
+                    ZaikoInfo.SUNPOU_4 = SpdComm.GetCellValue_Decimal(spd1_Main, (I + .Fld(fldId.SUNPOU_4).Dan), .Fld(fldId.SUNPOU_4).Retu)
                     ' Grid quantities enter the calculation with their sign reversed.
-                    ZaikoInfo.JITU_INSU = (SpdComm.GetCellValue_Decimal(spd1_Main, (I + .Fld(FKDef.gecD11FldNo.JITU_INSU).Dan), .Fld(FKDef.gecD11FldNo.JITU_INSU).Retu)) * (-1)
-                    ZaikoInfo.JITU_JUR = (SpdComm.GetCellValue_Decimal(spd1_Main, (I + .Fld(FKDef.gecD11FldNo.JITU_JUR).Dan), .Fld(FKDef.gecD11FldNo.JITU_JUR).Retu)) * (-1)
+                    ZaikoInfo.JITU_INSU = (SpdComm.GetCellValue_Decimal(spd1_Main, (I + .Fld(fldId.INSU).Dan), .Fld(fldId.INSU).Retu)) * (-1)
+                    ZaikoInfo.JITU_JUR = (SpdComm.GetCellValue_Decimal(spd1_Main, (I + .Fld(fldId.JUR).Dan), .Fld(fldId.JUR).Retu)) * (-1)
 
                     Dim _SyukkaFlLvl As FKDef.genmSyukkaFl
                     ' The numeric value in this column is cast straight to genmSyukkaFl, so it
                     ' must equal one of that enum's members.
-                    _SyukkaFlLvl = CType(SpdComm.GetCellValue_Decimal(spd1_Main, (I + .Fld(FKDef.gecD11FldNo.SOUKO_Yotei_QTY).Dan), .Fld(FKDef.gecD11FldNo.SOUKO_Yotei_QTY).Retu), FKDef.genmSyukkaFl)
+                    _SyukkaFlLvl = CType(SpdComm.GetCellValue_Decimal(spd1_Main, (I + .Fld(fldId.SYUKKA_FL).Dan), .Fld(fldId.SYUKKA_FL).Retu), FKDef.genmSyukkaFl)
 
                     '出荷済(発送済)フラグの取得
                     Dim strSyukkaFl As FKDef.genmSyukkaFl
@@ -170,8 +170,8 @@ Partial Public Class FRM_D11_001
 
                             ZaikoInfo.JITU_INSU = 0
                             ZaikoInfo.JITU_JUR = 0
-                            ZaikoInfo.YUKO_INSU = (SpdComm.GetCellValue_Decimal(spd1_Main, (I + .Fld(FKDef.gecD11FldNo.YUKO_INSU_MAEJORWK).Dan), .Fld(FKDef.gecD11FldNo.YUKO_INSU_MAEJORWK).Retu)) * (-1)
-                            ZaikoInfo.YUKO_JUR = (SpdComm.GetCellValue_Decimal(spd1_Main, (I + .Fld(FKDef.gecD11FldNo.YUKO_JUR_MAEJORWK).Dan), .Fld(FKDef.gecD11FldNo.YUKO_JUR_MAEJORWK).Retu)) * (-1)
+                            ZaikoInfo.YUKO_INSU = (SpdComm.GetCellValue_Decimal(spd1_Main, (I + .Fld(fldId.SyukkaInsu_Other).Dan), .Fld(fldId.SyukkaInsu_Other).Retu)) * (-1)
+                            ZaikoInfo.YUKO_JUR = (SpdComm.GetCellValue_Decimal(spd1_Main, (I + .Fld(fldId.SyukkaJur_Other).Dan), .Fld(fldId.SyukkaJur_Other).Retu)) * (-1)
 
                         End If
 
@@ -181,13 +181,13 @@ Partial Public Class FRM_D11_001
                             ' raises YUKO_INSU by 5. The fully shipped level uses the pre-edit
                             ' work columns, while the partial level below uses the current actual
                             ' quantities.
-                            ZaikoInfo.YUKO_INSU -= CDec(SpdComm.GetCellValue_Decimal(spd1_Main, (I + .Fld(FKDef.gecD11FldNo.YUKO_INSU_MAEJORWK).Dan), .Fld(FKDef.gecD11FldNo.YUKO_INSU_MAEJORWK).Retu)) * (-1)
-                            ZaikoInfo.YUKO_JUR -= CDec(SpdComm.GetCellValue_Decimal(spd1_Main, (I + .Fld(FKDef.gecD11FldNo.YUKO_JUR_MAEJORWK).Dan), .Fld(FKDef.gecD11FldNo.YUKO_JUR_MAEJORWK).Retu)) * (-1)
+                            ZaikoInfo.YUKO_INSU -= CDec(SpdComm.GetCellValue_Decimal(spd1_Main, (I + .Fld(fldId.SyukkaInsu_Other).Dan), .Fld(fldId.SyukkaInsu_Other).Retu)) * (-1)
+                            ZaikoInfo.YUKO_JUR -= CDec(SpdComm.GetCellValue_Decimal(spd1_Main, (I + .Fld(fldId.SyukkaJur_Other).Dan), .Fld(fldId.SyukkaJur_Other).Retu)) * (-1)
                         End If
                     ElseIf _SyukkaFlLvl = FKDef.genmSyukkaFl.Itibu Then
                         If Not s_SyukkaFl Then
-                            ZaikoInfo.YUKO_INSU -= CDec(SpdComm.GetCellValue_Decimal(spd1_Main, (I + .Fld(FKDef.gecD11FldNo.JITU_INSU).Dan), .Fld(FKDef.gecD11FldNo.JITU_INSU).Retu)) * (-1)
-                            ZaikoInfo.YUKO_JUR -= CDec(SpdComm.GetCellValue_Decimal(spd1_Main, (I + .Fld(FKDef.gecD11FldNo.JITU_JUR).Dan), .Fld(FKDef.gecD11FldNo.JITU_JUR).Retu)) * (-1)
+                            ZaikoInfo.YUKO_INSU -= CDec(SpdComm.GetCellValue_Decimal(spd1_Main, (I + .Fld(fldId.INSU).Dan), .Fld(fldId.INSU).Retu)) * (-1)
+                            ZaikoInfo.YUKO_JUR -= CDec(SpdComm.GetCellValue_Decimal(spd1_Main, (I + .Fld(fldId.JUR).Dan), .Fld(fldId.JUR).Retu)) * (-1)
                         End If
                     End If
 
@@ -246,10 +246,10 @@ Partial Public Class FRM_D11_001
                 '---編集-ED---
 
                 '寸法
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FKDef.gecD11FldNo.SUNPOU_1).Dan, m_SpdInfo.Fld(FKDef.gecD11FldNo.SUNPOU_1).Retu, FK13_ZAIKO.m_ZaikoInfo.SUNPOU_1, False)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FKDef.gecD11FldNo.SUNPOU_2).Dan, m_SpdInfo.Fld(FKDef.gecD11FldNo.SUNPOU_2).Retu, FK13_ZAIKO.m_ZaikoInfo.SUNPOU_2, False)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FKDef.gecD11FldNo.SUNPOU_3).Dan, m_SpdInfo.Fld(FKDef.gecD11FldNo.SUNPOU_3).Retu, FK13_ZAIKO.m_ZaikoInfo.SUNPOU_3, False)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FKDef.gecD11FldNo.SUNPOU_4).Dan, m_SpdInfo.Fld(FKDef.gecD11FldNo.SUNPOU_4).Retu, FK13_ZAIKO.m_ZaikoInfo.SUNPOU_4, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SUNPOU_1).Dan, m_SpdInfo.Fld(fldId.SUNPOU_1).Retu, FK13_ZAIKO.m_ZaikoInfo.SUNPOU_1, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SUNPOU_2).Dan, m_SpdInfo.Fld(fldId.SUNPOU_2).Retu, FK13_ZAIKO.m_ZaikoInfo.SUNPOU_2, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SUNPOU_3).Dan, m_SpdInfo.Fld(fldId.SUNPOU_3).Retu, FK13_ZAIKO.m_ZaikoInfo.SUNPOU_3, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SUNPOU_4).Dan, m_SpdInfo.Fld(fldId.SUNPOU_4).Retu, FK13_ZAIKO.m_ZaikoInfo.SUNPOU_4, False)
 
                 ' The dimensions are written first, so this follow-up processing sees the values
                 ' chosen in the picker.

@@ -373,18 +373,18 @@ Partial Public Class FRM_D11_001
             PI_LOT_NO = PI_LOT_NO.Trim
 
             PO_LotInfo.Initialize()
-            strSir_CD = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FldIdx.供給先).Dan, m_SpdInfo.Fld(FldIdx.供給先).Retu)
+            strSir_CD = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SIRSK_CD).Dan, m_SpdInfo.Fld(fldId.SIRSK_CD).Retu)
 
-            Dim strHin_JigyoType As String = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FldIdx.品種区分).Dan, m_SpdInfo.Fld(FldIdx.品種区分).Retu)
+            Dim strHin_JigyoType As String = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.HIN_SYU_BNR).Dan, m_SpdInfo.Fld(fldId.HIN_SYU_BNR).Retu)
 
-            Dim strHin_KikakuType As String = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FldIdx.規格タイプ).Dan, m_SpdInfo.Fld(FldIdx.規格タイプ).Retu)
-            Dim dblATU As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FldIdx.ATU).Dan, m_SpdInfo.Fld(FldIdx.ATU).Retu)
-            Dim dblHAB As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FldIdx.HAB).Dan, m_SpdInfo.Fld(FldIdx.HAB).Retu)
-            Dim dblHUT As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FldIdx.HUT).Dan, m_SpdInfo.Fld(FldIdx.HUT).Retu)
-            Dim dblDENSITY As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FldIdx.DENSITY).Dan, m_SpdInfo.Fld(FldIdx.DENSITY).Retu)
+            Dim strHin_KikakuType As String = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.Hin_KEIJOU_CD).Dan, m_SpdInfo.Fld(fldId.Hin_KEIJOU_CD).Retu)
+            Dim dblATU As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SUNPOU_1).Dan, m_SpdInfo.Fld(fldId.SUNPOU_1).Retu)
+            Dim dblHAB As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SUNPOU_2).Dan, m_SpdInfo.Fld(fldId.SUNPOU_2).Retu)
+            Dim dblHUT As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SUNPOU_3).Dan, m_SpdInfo.Fld(fldId.SUNPOU_3).Retu)
+            Dim dblDENSITY As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.Kou_HIJYU).Dan, m_SpdInfo.Fld(fldId.Kou_HIJYU).Retu)
 
-            Dim intHaitouKeisanFl As FKDef.genmJurKeiFl = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FldIdx.重量計算方式).Dan, m_SpdInfo.Fld(FldIdx.重量計算方式).Retu), FKDef.genmJurKeiFl)
-            Dim dblNet As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FldIdx.本数).Dan, m_SpdInfo.Fld(FldIdx.本数).Retu)
+            Dim intHaitouKeisanFl As FKDef.genmJurKeiFl = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.Kei_JUR_KEI_FL).Dan, m_SpdInfo.Fld(fldId.Kei_JUR_KEI_FL).Retu), FKDef.genmJurKeiFl)
+            Dim dblNet As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.INSU).Dan, m_SpdInfo.Fld(fldId.INSU).Retu)
 
             ''本数
             SB.Length = 0

@@ -136,10 +136,40 @@ Partial Public Class FRM_D11_001
         Hyo_METUKE              '、表面目付、非表示（民生品のみ表示）<2019/12/04 追加>
         Kei_JUR_KEI_FL          '、重量計算区分（民生品のみ表示）<2019/12/04 追加>
         SYUKKA_FL               '、売上出庫済フラグ(1=済、0=未)、非表示<2019/12/04 追加>
+        ' 以下、フォームの各処理が読み書きする非表示の作業項目
+        URI_DATA_NO             '、売上データNo、非表示
+        URI_KEIJYOU_KBN         '、売上計上区分、非表示
+        ROW_NO                  '、行番号、非表示
+        ROSU                    '、炉数、非表示
+        JyuSur                  '、受注数量、非表示
+        LOT_JUR_HTIJTANI        '、ロット重量の単位、非表示
+        LOT_JUR_LTI             '、ロット重量、非表示
+        LOT_GENNYU_FL           '、ロット現入フラグ、非表示
+        KTNK                    '、単価数量（基本単価）、非表示
+        TNK_KIRISAGE_GAK        '、単価切下額、非表示
+        OROSI_TNK               '、卸区分単価、非表示
+        SUR_GENKA_TNK           '、数量計算原価単価、非表示
+        JUR_GENKA_TNK           '、重量計算原価単価、非表示
+        ZAIKO_TNK               '、在庫単価、非表示
+        SYUKKA_TNK              '、出荷単価、非表示
+        JITU_BUNRYO             '、実分量、非表示
+        JIKA_TNK                '、時価単価、非表示
+        HYOJUN_BUNRYO           '、標準分量、非表示
+        HASU                    '、端数、非表示
+        KAZEI_TAISYO_GAK        '、課税対象額、非表示
+        HIKAZEI_GAK             '、非課税額、非表示
+        TEKIYO_FL               '、適用、非表示
+        BUSYO_TANTOU_CD         '、部署担当者、非表示
+        SAISYU_BANGOU           '、最終番号（経理システム）、非表示
+        SAISYU_GYOU             '、最終行番号（経理システム）、非表示
+        WORK_DEN_GYO            '、伝票行（作業用）、非表示
+        GENKAKE_FL              '、減掛フラグ、非表示
+        SIKIN_AMOUNT            '、消込済み資金額、非表示
+        TESURYO_AMOUNT          '、消込済み手数料、非表示
 
         ''' <summary>
-        ''' Count_All comes out as 85. Count_Dsp and MEI_SEQ share 42, so this counts the 42 members
-        ''' from DelChk to KAZEI_RM plus the 43 from MEI_SEQ to SYUKKA_FL.
+        ''' Count_All comes out as 114. Count_Dsp and MEI_SEQ share 42, so this counts the 42 members
+        ''' from DelChk to KAZEI_RM plus the 72 from MEI_SEQ to TESURYO_AMOUNT.
         ''' </summary>
         Count_All
     End Enum
@@ -179,6 +209,7 @@ Partial Public Class FRM_D11_001
         Ok
         Warikomi
         Err
+        Cancel      '利用者による中止
     End Enum
     ' 2017/02/15 Add End
 
@@ -743,7 +774,7 @@ Partial Public Class FRM_D11_001
 
             HIN_SYU_RM = ""
 
-            HIN_SYU_BNR = genmHinSyuBnr.Normal
+            HIN_SYU_BNR = genmHinSyuBnr.Hanbai
             SIRSK_RM = ""
             KAZEI_RM = ""
 

@@ -64,7 +64,7 @@ Partial Public Class FRM_D11_001
                             ' codes. e.Handled stays False, so F1 still reaches FncItiranKeyDown.
                             If strHikikomiKbn = "510" Or strHikikomiKbn = "511" Or strHikikomiKbn = "520" Or strHikikomiKbn = "521" Then '仮伝仮在
 
-                                If ShowZaikoItiran(lngRow, blnEditable) <> ERROR_SUCCESS Then
+                                If ShowZaikoItiran(lngRow, blnEditable) <> C_NORMAL Then
                                     ' Exit Select leaves only the inner Select. The message is
                                     ' shown in Finally.
                                     msg = "在庫一覧画面の表示に失敗しました"
@@ -87,14 +87,14 @@ Partial Public Class FRM_D11_001
                             If strHikikomiKbn = "590" Then '仮伝仮在
 
                                 '適用マスタの検索画面
-                                If FK02.FK02_Search_Tekiyou(Me.txtTekiCd.Text, True) = ERROR_SUCCESS Then
+                                If FK02.FK02_Search_Tekiyou(Me.txtTekiCd.Text, True) = C_NORMAL Then
 
                                     'データが変わっていれば更新ボタンをONにする
                                     If Me.txtTekiCd.Text <> FK02.gusrFK02_Tekiyou.TEKI_CD Then
                                         ChangeKosinBtnStateToCanUse()
                                     End If
 
-                                    Dim tp_Tek As FK02.gtypTeki_Rec = FK02.gusrFK02_Tekiyou
+                                    Dim tp_Tek As FK02.gtypTekiyou_Rec = FK02.gusrFK02_Tekiyou
                                     EditorUpdateFromCell()
                                     ' The cell receives both name parts joined with no separator.
                                     SpdComm.SetCellValue_String(Me.spd1_Main, lngRow + m_SpdInfo.Fld(11).Dan, m_SpdInfo.Fld(11).Retu, FK02.gusrFK02_Tekiyou.TEKI_NM1 & FK02.gusrFK02_Tekiyou.TEKI_NM2, True)
@@ -133,7 +133,7 @@ Partial Public Class FRM_D11_001
 
                             ' Only warehouses flagged in use and belonging to the signed-in user's
                             ' business group are offered.
-                            If FK02.FK02_Search_Souko(CStr(Me.txtEditorStr_Nm.Text), True, FK02.FK02Siyokbn.SiyoOn, Me.m_Tanto.JIGYOU_CD) = ERROR_SUCCESS Then
+                            If FK02.FK02_Search_Souko(CStr(Me.txtEditorStr_Nm.Text), True, FK02.FK02Siyokbn.SiyoOn, Me.m_Tanto.JIGYOU_CD) = C_NORMAL Then
 
                                 With Me.m_MeisaiInput_Souko
 
@@ -166,7 +166,7 @@ Partial Public Class FRM_D11_001
                             ' Field 38 shows the supplier name, while the search is seeded with
                             ' the supplier code from field 55.
                             strSirsk = SpdComm.GetCellValue_String(Me.spd1_Main, lngRow + m_SpdInfo.Fld(55).Dan, m_SpdInfo.Fld(55).Retu)
-                            If FK02.FK02_Search_Sirsk(strSirsk, True, FK02.FK02Siyokbn.SiyoOn, Me.m_sKnskInitJigyouCd) = ERROR_SUCCESS Then
+                            If FK02.FK02_Search_Sirsk(strSirsk, True, FK02.FK02Siyokbn.SiyoOn, Me.m_sKnskInitJigyouCd) = C_NORMAL Then
 
                                 '仕入先を設定return された値を取り込む
                                 Me.m_MeisaiInput_Sirsk = FK02.gusrFK02_Sirsk
@@ -191,7 +191,7 @@ Partial Public Class FRM_D11_001
                             e.Handled = True
                             e.Handled = True
 
-                            If FK02.FK02_Search_Souko(CStr(Me.txtEditorStr_Nm.Text), True, FK02.FK02Siyokbn.SiyoOn, Me.m_Tanto.JIGYOU_CD) = ERROR_SUCCESS Then
+                            If FK02.FK02_Search_Souko(CStr(Me.txtEditorStr_Nm.Text), True, FK02.FK02Siyokbn.SiyoOn, Me.m_Tanto.JIGYOU_CD) = C_NORMAL Then
 
                                 With Me.m_MeisaiInput_Souko
 
@@ -216,7 +216,7 @@ Partial Public Class FRM_D11_001
 
                             e.Handled = True
                             strSirsk = SpdComm.GetCellValue_String(Me.spd1_Main, lngRow + m_SpdInfo.Fld(55).Dan, m_SpdInfo.Fld(55).Retu)
-                            If FK02.FK02_Search_Sirsk(strSirsk, True, FK02.FK02Siyokbn.SiyoOn, Me.m_sKnskInitJigyouCd) = ERROR_SUCCESS Then
+                            If FK02.FK02_Search_Sirsk(strSirsk, True, FK02.FK02Siyokbn.SiyoOn, Me.m_sKnskInitJigyouCd) = C_NORMAL Then
 
                                 '仕入先を設定return された値を取り込む
                                 Me.m_MeisaiInput_Sirsk = FK02.gusrFK02_Sirsk
@@ -519,10 +519,12 @@ Partial Public Class FRM_D11_001
                             cKuroTkhnSuryo = SpdComm.GetCellValue_Decimal(Me.spd1_Main, lngRow + m_SpdInfo.Fld(18).Dan, m_SpdInfo.Fld(18).Retu)
                             cAkaTkhnSuryo = SpdComm.GetCellValue_Decimal(Me.spd1_Main, lngRow + m_SpdInfo.Fld(21).Dan, m_SpdInfo.Fld(21).Retu)
                             intCutTnkKbn = CType(SpdComm.GetCellValue_Integer(Me.spd1_Main, lngRow + m_SpdInfo.Fld(1).Dan, m_SpdInfo.Fld(1).Retu), FKDef.genmCutTnkKbn)
-                            If FK18Uri.ShowSansyo(Me, Me.m_Toksk.CD.Trim, strEigyouTantoCD, strTanka_Fugo,
-                                                  intCutTnkKbn, cHenpinJituSuryo, cHenpinKihonSuryo,
-                                                  cKuroTkhnSuryo, cAkaTkhnSuryo,
-                                                  cKihonTanka, strTanka_Fugo) = ERROR_SUCCESS Then
+                            ' 売上参照 (FK18Uri) は得意先と品番で過去単価を引く
+                            Dim infoFK18 As FK18Uri.gtypFK18UriInfo = Nothing
+                            infoFK18.Initialize()
+                            infoFK18.TOKSK_CD = Me.m_Toksk.CD.Trim
+                            infoFK18.HIN_CD = strEigyouTantoCD
+                            If FK18Uri.ShowSansyo(infoFK18, Me, cKihonTanka) = C_NORMAL Then
                                 ' Same sign rule as the F4 path.
                                 cKihonTanka = Math.Abs(cKihonTanka) * Me.m_DenkuUri(intDenkuIdx).TANKA_FUGO
                                 If Me.txtEditorNum.Value.Value <> cKihonTanka Then

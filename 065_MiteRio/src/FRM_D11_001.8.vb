@@ -186,17 +186,17 @@ Partial Public Class FRM_D11_001
 
                 ' Dan values below are row positions inside one record, 0 to 2 for the visible
                 ' fields. CHK and NO use RowSpan 3 to cover all three.
-                .DanSuu = C_DanSuu_Col '段数（段構成の時の最大段数）
+                .DanSuu = C_SPD_DANSUU_ONELINE '段数（段構成の時の最大段数）
 
                 ' Both counts start at zero because the loops only ever raise them to the largest
                 ' right edge seen. Without this reset, a second call would keep the old widths.
                 .ColCnt_Dsp = 0
                 .ColCnt_All = 0
-                .FldCnt_Dsp = fldId.END_OF_Disp + 1
+                .FldCnt_Dsp = (fldId.Count_Dsp - 1) + 1
                 ' This and the ReDim below index Fld directly by fldId values. The enum must
                 ' therefore run from 0 without gaps, with every visible field at or below
                 ' END_OF_Disp and every hidden one after it up to END_OF_ALL.
-                .FldCnt_All = fldId.END_OF_ALL + 1
+                .FldCnt_All = (fldId.Count_All - 1) + 1
 
                 'スプレッド項目の数だけメモリ再割り当て
                 ReDim .Fld(.FldCnt_All - 1)
@@ -208,7 +208,7 @@ Partial Public Class FRM_D11_001
             End With
 
             'スプレッド
-            For ii As Integer = 0 To fldId.END_OF_Disp
+            For ii As Integer = 0 To (fldId.Count_Dsp - 1)
 
                 With m_SpdInfo.Fld(ii)
 
@@ -227,69 +227,69 @@ Partial Public Class FRM_D11_001
                     .CanEditAsNewRow = False  '新しい行を追加する時に編集可
 
                     Select Case ii
-                        Case fldId.CHK
+                        Case fldId.DelChk
                             .Retu = 0
                             .Dan = 0
                             .RowSpan = 3
                             .IsSkip = True
                             .CellStyleNm = C_STYLENAME_CHK
                             .ValueAsNewRow = False
-                        Case fldId.NO
+                        Case fldId.CUT_KBN
                             .Retu = 1
                             .Dan = 0
                             .RowSpan = 3
                             .CellStyleNm = C_STYLENAME_INTEGER_MID  '50360 DB障害対応2
                             .ValueAsNewRow = 0 '50360 DB障害対応2
                             .CanEditAsNewRow = True
-                        Case fldId.TENPO
+                        Case fldId.JYU_NO
                             .Retu = 2
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT_RIGHT '50360 DB障害対応2
                             .ValueAsNewRow = "" '50360 DB障害対応2
-                        Case fldId.TENPOCD
+                        Case fldId.JLINE_NO
                             .Retu = 2
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_INTEGER_HIDE_ZERO '50360 DB障害対応2
                             .ValueAsNewRow = 0 '50360 DB障害対応2
-                        Case fldId.BUNRUI
+                        Case fldId.DENKU_RM
                             .Retu = 3
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = "" '50360 DB障害対応2
                             .CanEditAsNewRow = True
-                        Case fldId.SUPCD
+                        Case fldId.LOT_NO
                             .Retu = 4
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = "" '50360 DB障害対応2
                             .CanEditAsNewRow = True
-                        Case fldId.SUPNM
+                        Case fldId.LOT_RENBAN
                             .Retu = 4
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT_RIGHT '50360 DB障害対応2
                             .ValueAsNewRow = "" '50360 DB障害対応2
-                        Case fldId.CATEGORY
+                        Case fldId.HIN_CD
                             .Retu = 5
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = "" '50360 DB障害対応2
                             .CanEditAsNewRow = True
-                        Case fldId.CATEGORYNM
+                        Case fldId.KIKAKU
                             .Retu = 5
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = "" '50360 DB障害対応2
-                        Case fldId.HINCD
+                        Case fldId.SOUKO_CD
                             .Retu = 6
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = "" '50360 DB障害対応2
-                        Case fldId.NEWHINCD
+                        Case fldId.SOUKO_RM
                             .Retu = 6
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = "" '50360 DB障害対応2
-                        Case fldId.HINNM
+                        Case fldId.HIN_NM1
                             .Retu = 7
                             .Dan = 0
                             ' HINNM covers columns 7 to 10 when gunyUSE_SUNPOU_3 is 0, and columns
@@ -309,65 +309,65 @@ Partial Public Class FRM_D11_001
                             .ColSpan = 2
                             .CellStyleNm = C_STYLENAME_SUNPOU
                             .ValueAsNewRow = 0 '50360 DB障害対応2
-                        Case fldId.SUNPOU_2
+                        Case fldId.KOUSA_1_P
                             .Retu = 7
                             .Dan = 2
                             .CellStyleNm = C_STYLENAME_KOUSA
                             .ValueAsNewRow = 0 '50360 DB障害対応2
-                        Case fldId.SUNPOU_2_SUP
+                        Case fldId.KOUSA_1_N
                             .Retu = 8
                             .Dan = 2
                             .CellStyleNm = C_STYLENAME_KOUSA
                             .ValueAsNewRow = 0 '50360 DB障害対応2
-                        Case fldId.SUNPOU_3
+                        Case fldId.SUNPOU_2
                             .Retu = 9
                             .Dan = 1
                             .ColSpan = 2
                             .CellStyleNm = C_STYLENAME_SUNPOU
                             .ValueAsNewRow = 0 '50360 DB障害対応2
-                        Case fldId.SUNPOU_3_INF
+                        Case fldId.KOUSA_2_P
                             .Retu = 9
                             .Dan = 2
                             .CellStyleNm = C_STYLENAME_KOUSA
                             .ValueAsNewRow = 0 '50360 DB障害対応2
-                        Case fldId.SUNPOU_3_SUP
+                        Case fldId.KOUSA_2_N
                             .Retu = 10
                             .Dan = 2
                             .CellStyleNm = C_STYLENAME_KOUSA
                             .ValueAsNewRow = 0 '50360 DB障害対応2
-                        Case fldId.SUNPOU_4
+                        Case fldId.SUNPOU_3
                             .Retu = 11
                             .Dan = 1
                             .ColSpan = 2
                             .CellStyleNm = C_STYLENAME_SUNPOU
                             .ValueAsNewRow = 0 '50360 DB障害対応2
-                        Case fldId.SUNPOU_4_INF
+                        Case fldId.KOUSA_3_P
                             .Retu = 11
                             .Dan = 2
                             .CellStyleNm = C_STYLENAME_KOUSA
                             .ValueAsNewRow = 0 '50360 DB障害対応2
-                        Case fldId.SUNPOU_4_SUP
+                        Case fldId.KOUSA_3_N
                             .Retu = 12
                             .Dan = 2
                             .CellStyleNm = C_STYLENAME_KOUSA
                             .ValueAsNewRow = 0 '50360 DB障害対応2
-                        Case fldId.SUNPOU_5
+                        Case fldId.SUNPOU_4
                             .Retu = 13
                             .Dan = 1
                             .ColSpan = 2
                             .CellStyleNm = C_STYLENAME_SUNPOU
                             .ValueAsNewRow = 0 '50360 DB障害対応2
-                        Case fldId.SUNPOU_5_INF
+                        Case fldId.KOUSA_4_P
                             .Retu = 13
                             .Dan = 2
                             .CellStyleNm = C_STYLENAME_KOUSA
                             .ValueAsNewRow = 0 '50360 DB障害対応2
-                        Case fldId.SUNPOU_5_SUP
+                        Case fldId.KOUSA_4_N
                             .Retu = 14
                             .Dan = 2
                             .CellStyleNm = C_STYLENAME_KOUSA
                             .ValueAsNewRow = 0 '50360 DB障害対応2
-                        Case fldId.TANIJUR
+                        Case fldId.TANI_JUR
                             .Retu = 13
                             .Dan = 0
                             .ColSpan = 2
@@ -376,7 +376,7 @@ Partial Public Class FRM_D11_001
                             ' Numeric-style fields get 0D, so their new-row default is a Decimal.
                             ' Integer-code fields get an Integer 0 or an enum value.
                             .ValueAsNewRow = 0D
-                        Case fldId.SUR
+                        Case fldId.INSU
                             .Retu = 15
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_SUR
@@ -386,43 +386,43 @@ Partial Public Class FRM_D11_001
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_JUR
                             .ValueAsNewRow = 0D
-                        Case fldId.COLOR
+                        Case fldId.G_TANKA_KBN
                             .Retu = 16
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT_MID
                             .ValueAsNewRow = "" '50360 DB障害対応2
-                        Case fldId.COLORNM
+                        Case fldId.TANKA_KBN
                             .Retu = 16
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT_MID
                             .ValueAsNewRow = "" '50360 DB障害対応2
-                        Case fldId.LOT
+                        Case fldId.SUR_TANI_NM
                             .Retu = 17
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = "" '50360 DB障害対応2
-                        Case fldId.TANKAFIX
+                        Case fldId.CHOKUSO_FL
                             .Retu = 17
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_CHK
                             .ValueAsNewRow = False
                             .CanEditAsNewRow = False
-                        Case fldId.NAGASA
+                        Case fldId.URI_NAGASA
                             .Retu = 18
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_NAGASA
                             .ValueAsNewRow = 0D
-                        Case fldId.URI_SUR
+                        Case fldId.SUR
                             .Retu = 18
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_URI_SUR
                             .ValueAsNewRow = 0D
-                        Case fldId.TANKA_ZAN
+                        Case fldId.GENTANKA
                             .Retu = 19
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TANKA
                             .ValueAsNewRow = 0D
-                        Case fldId.KIN_ZAN
+                        Case fldId.GENKA
                             .Retu = 20
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_KIN
@@ -437,29 +437,29 @@ Partial Public Class FRM_D11_001
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_KIN
                             .ValueAsNewRow = 0D
-                        Case fldId.TITLE
+                        Case fldId.BIKOU
                             .Retu = 21
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = "" '50360 DB障害対応2
                             .CanEditAsNewRow = True
-                        Case fldId.SYOYOU
+                        Case fldId.SIRSK_RM
                             .Retu = 21
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = "" '50360 DB障害対応2
-                        Case fldId.TANAPRINT
+                        Case fldId.CHECK_MK
                             .Retu = 22
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_CHK
                             .ValueAsNewRow = False
                             .CanEditAsNewRow = True
-                        Case fldId.TANACD
+                        Case fldId.HIN_SYU_RM
                             .Retu = 22
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = "" '50360 DB障害対応2
-                        Case fldId.TANANM
+                        Case fldId.KAZEI_RM
                             .Retu = 23
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT
@@ -467,27 +467,27 @@ Partial Public Class FRM_D11_001
                         Case Else
                             '改修元営業部は抹消表示、改修先では非表示にするロジック
                             If gunyUSE_KOUSA = 0 Then
-                                If ii = fldId.SUNPOU_2 Then
+                                If ii = fldId.KOUSA_1_P Then
                                     GoTo continue_1
-                                ElseIf ii = fldId.SUNPOU_2_SUP Then
+                                ElseIf ii = fldId.KOUSA_1_N Then
+                                    GoTo continue_1
+                                ElseIf ii = fldId.SUNPOU_2 Then
+                                    'Nothing to do.
+                                ElseIf ii = fldId.KOUSA_2_P Then
+                                    GoTo continue_1
+                                ElseIf ii = fldId.KOUSA_2_N Then
                                     GoTo continue_1
                                 ElseIf ii = fldId.SUNPOU_3 Then
                                     'Nothing to do.
-                                ElseIf ii = fldId.SUNPOU_3_INF Then
+                                ElseIf ii = fldId.KOUSA_3_P Then
                                     GoTo continue_1
-                                ElseIf ii = fldId.SUNPOU_3_SUP Then
+                                ElseIf ii = fldId.KOUSA_3_N Then
                                     GoTo continue_1
                                 ElseIf ii = fldId.SUNPOU_4 Then
                                     'Nothing to do.
-                                ElseIf ii = fldId.SUNPOU_4_INF Then
+                                ElseIf ii = fldId.KOUSA_4_P Then
                                     GoTo continue_1
-                                ElseIf ii = fldId.SUNPOU_4_SUP Then
-                                    GoTo continue_1
-                                ElseIf ii = fldId.SUNPOU_5 Then
-                                    'Nothing to do.
-                                ElseIf ii = fldId.SUNPOU_5_INF Then
-                                    GoTo continue_1
-                                ElseIf ii = fldId.SUNPOU_5_SUP Then
+                                ElseIf ii = fldId.KOUSA_4_N Then
                                     GoTo continue_1
                                 End If
                             End If
@@ -516,19 +516,19 @@ continue_1:
 
             Dim wColTmp As Integer = m_SpdInfo.ColCnt_Dsp
             ' Hidden fields are packed to the right of the visible grid, filling Dan 0 up to
-            ' C_DanSuu_Col - 1 in one column before moving to the next. Starting at -1 makes the
-            ' first hidden field land on Dan 0 of column ColCnt_Dsp. If C_DanSuu_Col were 3 and
+            ' C_SPD_DANSUU_ONELINE - 1 in one column before moving to the next. Starting at -1 makes the
+            ' first hidden field land on Dan 0 of column ColCnt_Dsp. If C_SPD_DANSUU_ONELINE were 3 and
             ' ColCnt_Dsp 24, the first five hidden fields would sit at (24,0), (24,1), (24,2),
             ' (25,0), (25,1).
             Dim wDanTmp As Integer = -1
 
             'スプレッド（非表示項目）
-            For ii As Integer = fldId.END_OF_Disp + 1 To fldId.END_OF_ALL
+            For ii As Integer = (fldId.Count_Dsp - 1) + 1 To (fldId.Count_All - 1)
 
                 wDanTmp += 1
                 ' This wraps to a new column once the Dan index passes the last allowed row, so no
-                ' hidden cell ever gets a Dan outside 0 to C_DanSuu_Col - 1.
-                If wDanTmp > (C_DanSuu_Col - 1) Then
+                ' hidden cell ever gets a Dan outside 0 to C_SPD_DANSUU_ONELINE - 1.
+                If wDanTmp > (C_SPD_DANSUU_ONELINE - 1) Then
                     wDanTmp = 0
                     wColTmp += 1
                 End If
@@ -546,138 +546,49 @@ continue_1:
                     .CanEditAsNewRow = False
 
                     Select Case ii
-                        Case fldId.SOKO
+                        Case fldId.MEI_SEQ, fldId.JDATA_NO, fldId.JCNTER, fldId.JMEI_SEQ, _
+                             fldId.ZEIRIT, fldId.HIN_SYU_BNR, fldId.SIR_DATA_NO, fldId.SyukkaCnt_Other, _
+                             fldId.Hin_GENKA_HOU, fldId.Hin_SUR_KANRI_KBN, fldId.Hin_KNG_HSU_FL, fldId.Hin_YOTEI_SUR_YOUHI, _
+                             fldId.Hin_ZAIKO_YOUHI, fldId.Hin_LOT_FL, fldId.Hin_JUR_HSU_FL, fldId.Kei_JUR_KEI_FL, _
+                             fldId.SYUKKA_FL, fldId.URI_DATA_NO, fldId.URI_KEIJYOU_KBN, fldId.ROW_NO, _
+                             fldId.LOT_GENNYU_FL, fldId.BUSYO_TANTOU_CD, fldId.SAISYU_BANGOU, fldId.SAISYU_GYOU, _
+                             fldId.WORK_DEN_GYO
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = 0
-                        Case fldId.SOKO_FROM
-                            .CellStyleNm = C_STYLENAME_INTEGER
-                            .ValueAsNewRow = 0
-                        Case fldId.SOKO_TO
-                            .CellStyleNm = C_STYLENAME_INTEGER
-                            .ValueAsNewRow = -1
-                        Case fldId.SYUKKAFL
-                            .CellStyleNm = C_STYLENAME_INTEGER
-                            .ValueAsNewRow = 0
-                        Case fldId.CHECKSTATUS
+                        Case fldId.DENKU_CD, fldId.KAZEI_CD, fldId.HIN_SYU_CD, fldId.SIRSK_CD, _
+                             fldId.Hin_JIGYOU_CD, fldId.Hin_KOUSYU_CD, fldId.Hin_KEIJOU_CD, fldId.ROSU, _
+                             fldId.HASU
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
-                        Case fldId.HINCD
-                            .CellStyleNm = C_STYLENAME_TEXT
-                            .ValueAsNewRow = ""
-                        Case fldId.SYUKEI_GROUP
-                            .CellStyleNm = C_STYLENAME_TEXT
-                            .ValueAsNewRow = ""
-                        Case fldId.SUPNO
-                            .CellStyleNm = C_STYLENAME_INTEGER
-                            .ValueAsNewRow = 0
-                        Case fldId.TUKA_HANBAI
+                        Case fldId.ZEIOFF, fldId.ZEI, fldId.GEN_ZEIOFF, fldId.GEN_ZEI, _
+                             fldId.SyukkaKin_Other, fldId.JyuKin, fldId.TNK_KIRISAGE_GAK, fldId.KAZEI_TAISYO_GAK, _
+                             fldId.HIKAZEI_GAK, fldId.SIKIN_AMOUNT, fldId.TESURYO_AMOUNT
                             .CellStyleNm = C_STYLENAME_KIN
                             .ValueAsNewRow = 0D
-                        Case fldId.TUKA_SARAI
-                            .CellStyleNm = C_STYLENAME_KIN
-                            .ValueAsNewRow = 0D
-                        Case fldId.GENKA
-                            .CellStyleNm = C_STYLENAME_KIN
-                            .ValueAsNewRow = 0D
-                        Case fldId.HANBAI
-                            .CellStyleNm = C_STYLENAME_KIN
-                            .ValueAsNewRow = 0D
-                        Case fldId.BIKOU_1
-                            .CellStyleNm = C_STYLENAME_TEXT
-                            .ValueAsNewRow = ""
-                        Case fldId.BIKOU_2
-                            .CellStyleNm = C_STYLENAME_TEXT
-                            .ValueAsNewRow = ""
-                        Case fldId.BIKOU_3
-                            .CellStyleNm = C_STYLENAME_TEXT
-                            .ValueAsNewRow = ""
-                        Case fldId.POINT_SHINSEI 'Add 2019/09/04
-                            .CellStyleNm = C_STYLENAME_INTEGER
-                            .ValueAsNewRow = 0
-                        Case fldId.POINT_SYONIN 'Add 2019/09/04
-                            .CellStyleNm = C_STYLENAME_INTEGER
-                            .ValueAsNewRow = 0
-                        Case fldId.SYOKIKAKESUR 'Add 2020/08/20
+                        Case fldId.SyukkaInsu_Other, fldId.JyuInsu, fldId.JyuSur, fldId.Hin_YOTEI_SUR, _
+                             fldId.JITU_BUNRYO, fldId.HYOJUN_BUNRYO
                             .CellStyleNm = C_STYLENAME_SUR
                             .ValueAsNewRow = 0D
-                        Case fldId.SYOKIKAKEJUR 'Add 2020/08/20
+                        Case fldId.SyukkaJur_Other, fldId.JyuJur, fldId.LOT_JUR_HTIJTANI, fldId.LOT_JUR_LTI
                             .CellStyleNm = C_STYLENAME_JUR
                             .ValueAsNewRow = 0D
-                        Case fldId.SYOKIKAKENAGASA 'Add 2020/08/20
+                        Case fldId.SyukkaNagasa_Other, fldId.JyuNagasa
                             .CellStyleNm = C_STYLENAME_NAGASA
                             .ValueAsNewRow = 0D
-                        Case fldId.SYOKIKAKEZAN 'Add 2020/08/20
-                            .CellStyleNm = C_STYLENAME_KIN
-                            .ValueAsNewRow = 0D
-                        Case fldId.SYOKIKAKESUR_SAGAKU 'Add 2020/08/20
-                            .CellStyleNm = C_STYLENAME_SUR
-                            .ValueAsNewRow = 0D
-                        Case fldId.SYOKIKAKEJUR_SAGAKU 'Add 2020/08/20
-                            .CellStyleNm = C_STYLENAME_JUR
-                            .ValueAsNewRow = 0D
-                        Case fldId.SYOKIKAKENAGASA_SAGAKU 'Add 2020/08/20
-                            .CellStyleNm = C_STYLENAME_NAGASA
-                            .ValueAsNewRow = 0D
-                        Case fldId.SYOKIKAKEZAN_SAGAKU 'Add 2020/08/20
-                            .CellStyleNm = C_STYLENAME_KIN
-                            .ValueAsNewRow = 0D
-                        Case fldId.LOT_OPTION 'Add 2020/10/02 50922 R2.1アップデート対応
-                            .CellStyleNm = C_STYLENAME_TEXT
-                            .ValueAsNewRow = ""
-                        Case fldId.STOCK_MANAGE 'Add 2020/07/30 50883 R2アップデート対応
-                            .CellStyleNm = C_STYLENAME_INTEGER
-                            .ValueAsNewRow = FKDef.genmZaikoYouhi.NotNeed
-                        Case fldId.COST_METHOD 'Add 2020/07/30 50883 R2アップデート対応
-                            .CellStyleNm = C_STYLENAME_INTEGER
-                            .ValueAsNewRow = FKDef.genmGenkaHou.StandardCost
-                        Case fldId.SUR_KANRI_KBN 'Add 2020/07/30 50883 R2アップデート対応
-                            .CellStyleNm = C_STYLENAME_INTEGER
-                            .ValueAsNewRow = FKDef.genmSurKanriKbn.KanriSur
-                        Case fldId.KNGHSU_FL 'Add 2020/07/30 50883 R2アップデート対応
-                            .CellStyleNm = C_STYLENAME_INTEGER
-                            .ValueAsNewRow = FKDef.genmKngHsuFl.Down
-                        Case fldId.YOTEI_SUR_YOUHI 'Add 2020/07/30 50883 R2アップデート対応
-                            .CellStyleNm = C_STYLENAME_INTEGER
-                            .ValueAsNewRow = FKDef.genmYoteiSurYouhi.NotNeed
-                        Case fldId.YOTEI_SUR 'Add 2020/07/30 50883 R2アップデート対応
-                            .CellStyleNm = C_STYLENAME_SUR
-                            .ValueAsNewRow = 0D
-                        Case fldId.SUPPLIER_KIKAKU_TANKA 'Add 2020/07/30 50883 R2アップデート対応
+                        Case fldId.SurGenTnk_Standard, fldId.JurGenTnk_Standard, fldId.SurZaikoTnk, fldId.JurZaikoTnk, _
+                             fldId.KTNK, fldId.OROSI_TNK, fldId.SUR_GENKA_TNK, fldId.JUR_GENKA_TNK, _
+                             fldId.ZAIKO_TNK, fldId.SYUKKA_TNK, fldId.JIKA_TNK
                             .CellStyleNm = C_STYLENAME_TANKA
                             .ValueAsNewRow = 0D
-                        Case fldId.GENMAKER_TANKA 'Add 2020/07/30 50883 R2アップデート対応
-                            .CellStyleNm = C_STYLENAME_TANKA
-                            .ValueAsNewRow = 0D
-                        Case fldId.RIYOKANO_SUR 'Add 2020/07/30 50883 R2アップデート対応
-                            .CellStyleNm = C_STYLENAME_TANKA
-                            .ValueAsNewRow = 0D
-                        Case fldId.CON_MINMUM 'Add 2020/07/30 50883 R2アップデート対応
-                            .CellStyleNm = C_STYLENAME_TANKA
-                            .ValueAsNewRow = 0D
-                        Case fldId.LOT_FL 'Add 2020/07/30 50883 R2アップデート対応
-                            .CellStyleNm = C_STYLENAME_INTEGER
-                            .ValueAsNewRow = FKDef.genmLotFl.Normal
-                        Case fldId.HIJYU_SUM
+                        Case fldId.Kou_HIJYU
                             .CellStyleNm = C_STYLENAME_HIJYU
                             .ValueAsNewRow = 0D
-                        Case fldId.MATSUKE_SUM
+                        Case fldId.Hyo_METUKE
                             .CellStyleNm = C_STYLENAME_METUKE
                             .ValueAsNewRow = 0D
-                        Case fldId.JUR_HSU_FL
-                            .CellStyleNm = C_STYLENAME_INTEGER
-                            .ValueAsNewRow = FKDef.genmJurHsuFl.MarumeJis
-                        Case fldId.YOTEI_SUR_YOUHI_BEFORE 'Add 2023/06/20 各社修正対応 【No172】
-                            .CellStyleNm = C_STYLENAME_TEXT
-                            .ValueAsNewRow = ""
-                        Case fldId.YOTEI_SUR_BEFORE 'Add 2023/06/20 各社修正対応 【No172】
-                            .CellStyleNm = C_STYLENAME_TEXT
-                            .ValueAsNewRow = ""
-                        Case fldId.KOUSU 'Add 2023/06/20 各社修正対応 【No279】
-                            .CellStyleNm = C_STYLENAME_INTEGER
-                            .ValueAsNewRow = 0
-                        Case fldId.SYUKKAFL_MEISAI '2023/09/04 各社対応 【No241】
-                            .CellStyleNm = C_STYLENAME_INTEGER
-                            .ValueAsNewRow = FKDef.genmSyukkaFl.Mi
+                        Case fldId.TEKIYO_FL, fldId.GENKAKE_FL
+                            .CellStyleNm = C_STYLENAME_CHK
+                            .ValueAsNewRow = False
                         Case Else
                             ' The same rule holds for hidden fields: every fldId from END_OF_Disp
                             ' + 1 to END_OF_ALL needs a Case here, otherwise the whole setup

@@ -76,6 +76,21 @@ Partial Public Class FRM_D11_001
 
     Private Const C_GAMEN_NAME As String = "売上入力"
 
+    ' 処理結果 (正常終了 / 異常終了)
+    Private Const C_NORMAL As Integer = Com01Def.ERR_NORMAL
+    Private Const C_FATALERROR As Integer = Com01Def.FUNCTION_UNDEF_ERR_CODE
+    ' スプレッド項目Idxなし
+    Private Const CC_INVALID_IDX As Integer = -1
+    ' 検索・チェック系関数の戻り値 (0:正常 15:該当なし -255:異常 1:利用者のキャンセル)
+    Private Const PROC_SUCCEED As Integer = Com01Def.Com01Err.Ok
+    Private Const PROC_NO_DATA As Integer = Com01Def.Com01Err.Inv
+    Private Const PROC_FAIL As Integer = Com01Def.FUNCTION_UNDEF_ERR_CODE
+    Private Const PROC_CANCEL As Integer = 1
+    ' ZaikoCheck の戻り値 (0:正常 15:該当なし 100:在庫エラー)
+    Private Const ZAIKO_CHECK_SUCCEED As Integer = 0
+    Private Const ZAIKO_CHECK_NO_DATA As Integer = 15
+    Private Const ZAIKO_CHECK_ERR As Integer = 100
+
 #End Region
 
 #Region "  spd上での列の幅設定 "
@@ -211,9 +226,9 @@ Partial Public Class FRM_D11_001
 
 #Region " 得意先伝票 "
 
-    Private m_Toksk As gtypToksk
+    Private m_Toksk As CLS_M32_Toksk.gtypToksk
 
-    Private m_Seqsk As gtypToksk
+    Private m_Seqsk As CLS_M32_Toksk.gtypToksk
 
     Private m_KazeiAll As MDL_FK14.gtypFK14Kazei()
 

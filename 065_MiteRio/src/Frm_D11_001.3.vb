@@ -655,7 +655,7 @@ Partial Public Class FRM_D11_001
     ''' <remarks></remarks>
     Private Sub txtJyuNo_KeyDown(sender As Object, e As KeyEventArgs) Handles txtJyuNo.KeyDown
 
-        Dim lstJyu As New List(Of FK03Jyu.gtypFK03Jyu)
+        Dim lstJyu As New List(Of OrderLookup.OrderRecord)
 
         Select Case e.KeyCode
             Case Keys.Space, Keys.F4
@@ -667,7 +667,7 @@ Partial Public Class FRM_D11_001
 
                 ' Both permission checks must pass for this flag to be True. And evaluates both
                 ' calls.
-                Dim intRet As Integer = FK03Jyu.ShowSansyo(Me, lstJyu, FK03Jyu.genmFK03InitialCond_SyukkaFl.Mi, False, FK01.FK01_Kengen_CanUse(m_nKyokaKbn_JyuDsp) And FK01.FK01_Kengen_CanSyokai(m_nKyokaKbn_JyuDsp), FK03Jyu.genmFK03JyuInitialCond_LogData.OutOfUse, False)
+                Dim intRet As Integer = OrderLookup.ShowSansyo(Me, lstJyu, OrderLookup.genmFK03InitialCond_SyukkaFl.Mi, False, FK01.FK01_Kengen_CanUse(m_nKyokaKbn_JyuDsp) And FK01.FK01_Kengen_CanSyokai(m_nKyokaKbn_JyuDsp), OrderLookup.genmFK03JyuInitialCond_LogData.OutOfUse, False)
                 FK01.FK01_FncToTopGamen(Me.Handle, "")
 
                 If intRet <> 0 Then Exit Sub
@@ -704,7 +704,7 @@ Partial Public Class FRM_D11_001
                     If FK01.gkinoURI_HISSU_JYUNO And Trim(txtJyuNo.Text) = "" Then
                         e.Handled = True
 
-                        Dim intRet As Integer = FK03Jyu.ShowSansyo(Me, lstJyu, FK03Jyu.genmFK03InitialCond_SyukkaFl.Mi, False, FK01.FK01_Kengen_CanUse(m_nKyokaKbn_JyuDsp) And FK01.FK01_Kengen_CanSyokai(m_nKyokaKbn_JyuDsp), FK03Jyu.genmFK03JyuInitialCond_LogData.OutOfUse, False)
+                        Dim intRet As Integer = OrderLookup.ShowSansyo(Me, lstJyu, OrderLookup.genmFK03InitialCond_SyukkaFl.Mi, False, FK01.FK01_Kengen_CanUse(m_nKyokaKbn_JyuDsp) And FK01.FK01_Kengen_CanSyokai(m_nKyokaKbn_JyuDsp), OrderLookup.genmFK03JyuInitialCond_LogData.OutOfUse, False)
                         FK01.FK01_FncToTopGamen(Me.Handle, "")
 
                         If intRet = 0 Then

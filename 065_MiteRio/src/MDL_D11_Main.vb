@@ -89,11 +89,15 @@ Module MDL_D11_Main
     Public Structure typCopySetting
         Public Old_DATA_NO As Integer
         Public Old_TOKSK_CD As String
+        Public Old_TOKSK_NM1 As String
+        Public Old_TOKSK_NM2 As String
         Public Old_SEQSK_CD As String
         Public Old_TAX_PROC_FL As genmTaxProcFl
         Public Old_GENKAKE_FL As genmGenKakeFl
 
         Public New_TOKSK_CD As String
+        Public New_TOKSK_NM1 As String
+        Public New_TOKSK_NM2 As String
         Public New_TAX_PROC_FL As genmTaxProcFl
         Public New_GENKAKE_FL As genmGenKakeFl
     End Structure
@@ -113,6 +117,17 @@ Module MDL_D11_Main
         Dim ZEIOFF As Decimal
         Dim ZEI As Decimal
         Dim IKKATUZEI As Decimal
+        Dim HasuuZei As Decimal     '一括税額と行税額合計との端数差
+        Public Sub Initialize()
+            ZEIRIT = 0
+            KAZEI_CD = ""
+            KAZEI_RM = ""
+            KIN = 0
+            ZEIOFF = 0
+            ZEI = 0
+            IKKATUZEI = 0
+            HasuuZei = 0
+        End Sub
     End Structure
 #End Region
 

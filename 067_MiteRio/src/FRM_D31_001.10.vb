@@ -300,7 +300,7 @@ Partial Public Class FRM_D31_001
             Select Case m_DenkuSir(i).GENKAKE_FL
                 ' A type flagged All is offered for both cash and credit purchases. Any other flag
                 ' shows only when it equals the one passed in.
-                Case FKDef.genmGenKakeFl.All, PI_GenkakeFl
+                Case FKDef.genmGenKakeFl.None, PI_GenkakeFl
                     cboEditor_Denku.Items(i).Visible = True
                     ' Hides the slip type whose Tag is "114" unless the unpaid-balance option is
                     ' Ari, even when its cash/credit flag matches.

@@ -71,7 +71,7 @@ Partial Public Class FRM_D31_001
 
             lngRtn = ErrCheck_DoujiHtuSir_1(nHtuNo, strSirCd, cllJdataNoLst, strErrMsg)
             If lngRtn <> 0 Then
-                If lngRtn = CInt(FKCom.DB_STS.NotFound) Then
+                If lngRtn = Com01Def.C_ERR_NODATA Then
                     bFormClosePre = False
                 End If
 
@@ -412,7 +412,7 @@ Partial Public Class FRM_D31_001
         '
         '戻値：なし
         '------------------------------------------------------------------------------------
-        Dim wkTaxLine As New MDL_Main.typTotalByZeirit
+        Dim wkTaxLine As New MDL_D31_Main.typTotalByZeirit
 
         If g_TotalByZeirit.Count > 0 Then
             For idx As Integer = 0 To g_TotalByZeirit.Count - 1
@@ -663,7 +663,7 @@ Partial Public Class FRM_D31_001
                 ' NotFound means the number is free. 0 means it already exists, and the user is
                 ' asked, with No as the default. Any other code is a lookup error, and the message
                 ' comes from GetDenpyoLst.
-                If lngRtn <> CInt(FKCom.DB_STS.NotFound) Then
+                If lngRtn <> Com01Def.C_ERR_NODATA Then
                     If lngRtn = 0 Then
                         If MessageBox.Show("入力された伝票Noは既に存在していますが、" &
                                            ControlChars.CrLf &
@@ -698,7 +698,7 @@ Partial Public Class FRM_D31_001
                 lngRtn = GetSirskStruct(txtSirskCd.Text, "", MstDef.defFindSiyoKbn.All)
                 If lngRtn <> 0 Then
                     PO_FocusCtl = txtSirskCd
-                    If lngRtn = CInt(FKCom.DB_STS.NotFound) Then
+                    If lngRtn = Com01Def.C_ERR_NODATA Then
                         PO_ErrMsg = "入力された仕入先コードは存在しません。"
                     End If
                     Exit Try
@@ -757,7 +757,7 @@ Partial Public Class FRM_D31_001
                     lngRtn = m_clsJyu.GetOneDenpyo(m_Target.JDATA_NO, wkJyu, PO_ErrMsg, False, Nothing)
                     If lngRtn <> 0 Then
                         PO_FocusCtl = txtJyuNo
-                        If lngRtn = CInt(FKCom.DB_STS.NotFound) Then
+                        If lngRtn = Com01Def.C_ERR_NODATA Then
                             PO_ErrMsg = "入力された受注Noは存在しません。"
                         End If
                         Exit Try
@@ -766,7 +766,7 @@ Partial Public Class FRM_D31_001
                     lngRtn = Seek_D21_HTU_HD_JDataNo(m_Target.JDATA_NO, PO_ErrMsg)
                     ' 0 means a match was found, so the order is rejected. Other codes are lookup
                     ' errors, and the seek's own message is kept.
-                    If lngRtn <> CInt(FKCom.DB_STS.NotFound) Then
+                    If lngRtn <> Com01Def.C_ERR_NODATA Then
                         PO_FocusCtl = txtJyuNo
                         If lngRtn = 0 Then
                             PO_ErrMsg = "指定された受注Noは既に発注入力されています。"
@@ -775,7 +775,7 @@ Partial Public Class FRM_D31_001
                     End If
 
                     lngRtn = Seek_D12_URI_BD_JDataNo(m_Target.JDATA_NO, PO_ErrMsg)
-                    If lngRtn <> CInt(FKCom.DB_STS.NotFound) Then
+                    If lngRtn <> Com01Def.C_ERR_NODATA Then
                         PO_FocusCtl = txtJyuNo
                         If lngRtn = 0 Then
                             PO_ErrMsg = "指定された受注Noは既に売上同時仕入されています。"
@@ -786,7 +786,7 @@ Partial Public Class FRM_D31_001
                     lngRtn = MakeSirData_From_JyuData(wkJyu, m_SirNew, PO_ErrMsg)
                     If lngRtn <> 0 Then
                         PO_FocusCtl = txtJyuNo
-                        If lngRtn = CInt(FKCom.DB_STS.NotFound) Then
+                        If lngRtn = Com01Def.C_ERR_NODATA Then
                             PO_ErrMsg = "指定された受注伝票には、仕入対象となる明細がありません。"
                         End If
                         Exit Try
@@ -797,7 +797,7 @@ Partial Public Class FRM_D31_001
                 lngRtn = m_clsHtu.GetOneDenpyo(m_Target.HDATA_NO, wkHtu, PO_ErrMsg, False, m_NyuukaInfo)
                 If lngRtn <> 0 Then
                     PO_FocusCtl = txtHtuNo
-                    If lngRtn = CInt(FKCom.DB_STS.NotFound) Then
+                    If lngRtn = Com01Def.C_ERR_NODATA Then
                         PO_ErrMsg = "入力された発注Noは存在しません。"
                     End If
                     Exit Try
@@ -809,7 +809,7 @@ Partial Public Class FRM_D31_001
                 lngRtn = GetSirskStruct(wkHtu.SIRSK_CD, wkHtu.SIHSK_CD, MstDef.defFindSiyoKbn.All)
                 If lngRtn <> 0 Then
                     PO_FocusCtl = txtHtuNo
-                    If lngRtn = CInt(FKCom.DB_STS.NotFound) Then
+                    If lngRtn = Com01Def.C_ERR_NODATA Then
                         PO_ErrMsg = "システムエラーです。" &
                                     ControlChars.CrLf & ControlChars.CrLf &
                                     "指定発注伝票の仕入先コード（" & m_SirNew.SIRSK_CD & "）が仕入先マスタから削除されているため、" &
@@ -861,7 +861,7 @@ Partial Public Class FRM_D31_001
                 lngRtn = MakeSirData_From_HtuData(wkHtu, m_SirNew, PO_ErrMsg)
                 If lngRtn <> 0 Then
                     PO_FocusCtl = txtHtuNo
-                    If lngRtn = CInt(FKCom.DB_STS.NotFound) Then
+                    If lngRtn = Com01Def.C_ERR_NODATA Then
                         ' NotFound from the build means every order line is already received.
                         PO_ErrMsg = "指定された発注伝票は全行入荷済みです。"
                     End If

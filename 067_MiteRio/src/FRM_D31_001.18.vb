@@ -326,7 +326,7 @@ Partial Public Class FRM_D31_001
                                 ' 処理スルー
                                 Case Is = Sime_YMD
                                     ' 社内領収書発行済
-                                    If m_Sihsk.SHA_FL = FKDef.genmShaFl.Syori Then
+                                    If m_Sihsk.SHA_FL = FKDef.genmShaFl.Sumi Then
                                         If FK01.gunySIHAKYOKA_KBN <> FKDef.genmKyokaKbn.Ari Then
                                             With m_GamenKyoka
                                                 .EditValue = False
@@ -339,7 +339,7 @@ Partial Public Class FRM_D31_001
                                                 Me.Show()
                                             End If
 
-                                            If m_Sihsk.CHU_PRN_FL = FKDef.genmChuPrnFl.Miprn Then
+                                            If m_Sihsk.CHU_PRN_FL = FKDef.genmChuPrnFL.Nasi Then
                                                 MessageBox.Show(Sime_Disp & "の支払締切済みです。" & vbCrLf &
                                                                 "修正できません。",
                                                                C_GAMEN_NAME,
@@ -366,7 +366,7 @@ Partial Public Class FRM_D31_001
                                                 Me.Show()
                                             End If
 
-                                            If m_Sihsk.CHU_PRN_FL = FKDef.genmChuPrnFl.Miprn Then
+                                            If m_Sihsk.CHU_PRN_FL = FKDef.genmChuPrnFL.Nasi Then
                                                 MessageBox.Show(Sime_Disp & "の支払締切済みですので修正できません。",
                                                             C_GAMEN_NAME,
                                                            MessageBoxButtons.OK,
@@ -470,14 +470,14 @@ Partial Public Class FRM_D31_001
 
                     ' 採番の範囲内かチェック
                     bWK = False
-                    ' Deletion checks HDATA_NO, with the same rule that MAX_NO 0 leaves only the
-                    ' lower bound.
+                    ' Deletion checks DATA_NO as the edit branch does, with the same rule that
+                    ' MAX_NO 0 leaves only the lower bound.
                     If m_Saiban.MAX_NO <> 0 Then
-                        If m_Saiban.MIN_NO > m_SirNew.HDATA_NO OrElse m_SirNew.HDATA_NO > m_Saiban.MAX_NO Then
+                        If m_Saiban.MIN_NO > m_SirNew.DATA_NO OrElse m_SirNew.DATA_NO > m_Saiban.MAX_NO Then
                             bWK = True
                         End If
                     Else
-                        If m_Saiban.MIN_NO > m_SirNew.HDATA_NO Then
+                        If m_Saiban.MIN_NO > m_SirNew.DATA_NO Then
                             bWK = True
                         End If
                     End If
@@ -543,11 +543,11 @@ Partial Public Class FRM_D31_001
                             ' 処理スルー
                             Case Is = Sime_YMD
                                 ' 社内領収書発行済
-                                If m_Sihsk.SHA_FL = FKDef.genmShaFl.Syori Then
+                                If m_Sihsk.SHA_FL = FKDef.genmShaFl.Sumi Then
                                     If FK01.gunySIHAKYOKA_KBN <> FKDef.genmKyokaKbn.Ari Then
                                         m_GamenKyoka.DbKousin = False
 
-                                        If m_Sihsk.CHU_PRN_FL = FKDef.genmChuPrnFl.Miprn Then
+                                        If m_Sihsk.CHU_PRN_FL = FKDef.genmChuPrnFL.Nasi Then
                                             MessageBox.Show(Sime_Disp & "の支払締切済みです。" & vbCrLf &
                                                             "削除できません。",
                                                          C_GAMEN_NAME,
@@ -564,7 +564,7 @@ Partial Public Class FRM_D31_001
                                 Else
                                     If FK01.gunySIHAKYOKA_KBN <> FKDef.genmKyokaKbn.Ari Then
                                         m_GamenKyoka.DbKousin = False
-                                        If m_Sihsk.CHU_PRN_FL = FKDef.genmChuPrnFl.Miprn Then
+                                        If m_Sihsk.CHU_PRN_FL = FKDef.genmChuPrnFL.Nasi Then
                                             MessageBox.Show(Sime_Disp & "の支払締切済みですので削除できません。",
                                                             C_GAMEN_NAME,
                                                             MessageBoxButtons.OK,
@@ -699,7 +699,7 @@ Partial Public Class FRM_D31_001
             End With
 
             ' 加工区分の設定(仕入先の加工印刷区分による)
-            If m_Sirsk.KAKOU_PRN_FL <> FKDef.genmKakouPrnFl.Tuujyou Then
+            If m_Sirsk.KAKOU_PRN_FL <> FKDef.genmKakouPrnFl.Nasi Then
                 ' Any KAKOU_PRN_FL other than Tuujyou marks the purchase as processing.
                 m_Target.KAKOU_FL = FKDef.genmKakouFl.Kakou         ' 加工区分
             Else

@@ -155,7 +155,7 @@ Partial Public Class FRM_D31_001
                 objSirBd.JLINE_NO = PI_JyuData.Bd(intJyuBdIdx).LINE_NO       '対象受注行No
 
                 '□倉庫コード・名称
-                If m_Target.KAKOU_FL = FKDef.genmKakouFl.Nomal Then
+                If m_Target.KAKOU_FL = FKDef.genmKakouFl.Sir Then
                     objSirBd.SOUKO_CD = PI_JyuData.Bd(intJyuBdIdx).SOUKO_CD
                     objSirBd.SOUKO_RM = PI_JyuData.Bd(intJyuBdIdx).SOUKO_RM
                     objSirBd.Sou_JIGYOU_CD = PI_JyuData.Bd(intJyuBdIdx).Sou_JIGYOU_CD

@@ -166,7 +166,7 @@ Partial Public Class FRM_D31_001
                     tmpTeian_Bd.SOUKO_RM = PI_HtuData.Bd(Idx).SOUKO_RM
                     tmpTeian_Bd.Sou_JIGYOU_CD = PI_HtuData.Bd(Idx).Sou_JIGYOU_CD
                 Else
-                    If PI_HtuData.Bd(Idx).Hin_LOT_FL = genmHinLotFl.Nasi Then
+                    If PI_HtuData.Bd(Idx).Hin_LOT_FL = genmLotFl.Normal Then
                         tmpTeian_Bd.SOUKO_CD = PI_HtuData.Bd(Idx).SOUKO_CD
                         tmpTeian_Bd.SOUKO_RM = PI_HtuData.Bd(Idx).SOUKO_RM
                         tmpTeian_Bd.Sou_JIGYOU_CD = PI_HtuData.Bd(Idx).Sou_JIGYOU_CD

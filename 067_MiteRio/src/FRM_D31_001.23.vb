@@ -10,14 +10,14 @@ Partial Public Class FRM_D31_001
 
     ''' <summary>
     ''' Builds a purchase slip from outstanding order lines for a purchase created together with a
-    ''' sale. Returns RTN_OK or RTN_ERR, and PO_ErrMsg holds the reason when one is set.
+    ''' sale. Returns RTN_OK or C_ERR, and PO_ErrMsg holds the reason when one is set.
     ''' </summary>
     Private Function MakeSirData_From_HtuData_DoujiHtuSir(ByRef PI_UriHd As CLS_D11_Uri.gtypUriHd, ByRef PI_HtuHd As CLS_D21_Htu.gtypHtuHd,
                                                ByRef PI_HtuBdLst As List(Of typMeiHLineNoInput), PI_HDataNoCnt As Integer,
                                                ByRef PO_SirData As CLS_D31_Sir.gtypSirHd, ByRef PO_ErrMsg As String) As Integer
 
         Const FUNCTION_NAME As String = "Private Function MakeSirData_From_HtuData_Douji"
-        Dim intRtn As Integer = RTN_ERR, intIdx As Integer
+        Dim intRtn As Integer = C_ERR, intIdx As Integer
         Dim wkSirBd As New CLS_D31_Sir.gtypSirBd
         Dim intLineNo As Integer = 0, idx As Integer, idx2 As Integer
 
@@ -25,7 +25,7 @@ Partial Public Class FRM_D31_001
             PO_ErrMsg = ""
 
             PO_SirData.Initialize()
-            ' A missing or empty line list returns RTN_ERR, leaving PO_SirData initialized and
+            ' A missing or empty line list returns C_ERR, leaving PO_SirData initialized and
             ' without lines.
             If PI_HtuBdLst Is Nothing OrElse PI_HtuBdLst.Count = 0 Then
                 PO_ErrMsg = "未入荷発注明細のリスト(PI_HtuBdLst)がセットされていません。" & vbCrLf _
@@ -79,7 +79,7 @@ Partial Public Class FRM_D31_001
                 Else
                     strTanCd = Trim(m_Sirsk.EIG_TNT_CD)
                 End If
-                ' A failed staff lookup returns RTN_ERR with PO_ErrMsg left empty.
+                ' A failed staff lookup returns C_ERR with PO_ErrMsg left empty.
                 If FK02_Search_Tanto(strTanCd, False, FK02Siyokbn.SiyoAll, "", "") < 0 Then
                     Exit Try
                 End If
@@ -160,7 +160,7 @@ Partial Public Class FRM_D31_001
 
                 ' Order slip codes map to purchase codes, and GENKAKE_FL chooses the cash (12x) or
                 ' credit (11x) form. "014" and "090" have no cash form. Any other code ends the
-                ' build with RTN_ERR, and lines already added stay in PO_SirData.Bd.
+                ' build with C_ERR, and lines already added stay in PO_SirData.Bd.
                 Select Case PI_HtuBdLst(idx).DENKU_CD
                     Case "010", "020"
                         Select Case PO_SirData.GENKAKE_FL
@@ -367,7 +367,7 @@ Partial Public Class FRM_D31_001
         ' Recalculates line taxes for lines before gunyTAX_LAST_LINE_NO and adds them to the
         ' per-rate totals. Later lines are moved out of m_SirNew.Bd into m_TaxLineOldData.
         Const FUNCTION_NAME As String = "PullOutTaxInfoFromBdList"
-        Dim intRtn As Integer = RTN_ERR, idx As Integer, idxRemove As Integer
+        Dim intRtn As Integer = C_ERR, idx As Integer, idxRemove As Integer
         Dim wkSirBd As New CLS_D31_Sir.gtypSirBd, wkLineMeiSeqlst As New List(Of Integer)
         Dim idx2 As Integer
         Try
@@ -437,7 +437,7 @@ Partial Public Class FRM_D31_001
         ' Resets the slip header for the newly chosen supplier in m_Sirsk and clears fields tied
         ' to the previous one. Lines in Bd are not touched.
         Const FUNCTION_NAME As String = "ReplaceHdFields_ForSirskChanging"
-        Dim intRtn As Integer = RTN_ERR
+        Dim intRtn As Integer = C_ERR
         Dim ChokuRec As New FK02.gtypChokuso_Rec, ChokuFurikaeFlg As Boolean = False
         Dim strWk As String = ""
 
@@ -461,7 +461,7 @@ Partial Public Class FRM_D31_001
                 Else
                     .TAN_CD = Trim(m_Sirsk.EIG_TNT_CD)
                 End If
-                ' If the staff lookup fails, RTN_ERR is returned with the supplier fields above
+                ' If the staff lookup fails, C_ERR is returned with the supplier fields above
                 ' already replaced.
                 If FK02_Search_Tanto(.TAN_CD, False, FK02Siyokbn.SiyoAll, "", "") < 0 Then
                     Exit Try

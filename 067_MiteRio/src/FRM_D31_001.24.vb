@@ -250,7 +250,7 @@ Partial Public Class FRM_D31_001
                     '
                     '単価再設定
                     '
-                    If MDL_Main.g_CopySetting.Old_TAX_PROC_FL = FKDef.genmTaxProcFl.DenUti AndAlso m_Target.TAX_PROC_FL <> FKDef.genmTaxProcFl.DenUti Then
+                    If MDL_D31_Main.g_CopySetting.Old_TAX_PROC_FL = FKDef.genmTaxProcFl.DenUti AndAlso m_Target.TAX_PROC_FL <> FKDef.genmTaxProcFl.DenUti Then
                         '納品書複写時　内税→外税
                         Call Com07.COM07_CalcZeiOff(SirBdCurrent.TANKA, CDec(SirBdCurrent.ZEIRIT), Com07.Com07_Zeikbn.Uti,
                                                     CType(m_Sirsk.TAX_HSU_FL, Com07.Com07_RoundKbn), TankaNa, TankaUti)
@@ -258,7 +258,7 @@ Partial Public Class FRM_D31_001
                         '税抜単価
                         SirBdCurrent.TANKA = TankaNa
 
-                    ElseIf MDL_Main.g_CopySetting.Old_TAX_PROC_FL <> FKDef.genmTaxProcFl.DenUti AndAlso m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.DenUti Then
+                    ElseIf MDL_D31_Main.g_CopySetting.Old_TAX_PROC_FL <> FKDef.genmTaxProcFl.DenUti AndAlso m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.DenUti Then
                         '納品書複写時　（外税or税抜）→内税
                         Call Com07.COM07_CalcZeiOff(SirBdCurrent.TANKA, CDec(SirBdCurrent.ZEIRIT), Com07.Com07_Zeikbn.Soto,
                                                     CType(m_Sirsk.TAX_HSU_FL, Com07.Com07_RoundKbn), TankaNa, TankaUti)

@@ -79,7 +79,7 @@ Partial Public Class FRM_D31_001
             PO_GenZaiko.Std_Sunpou = ZaikoMst.STD_SUNPOU
 
             Select Case m_Mode
-                Case MyMode.Add_1, MyMode.Add_2, MyMode.Copy_1, MyMode.Copy_2
+                Case MyMode.Add_1, MyMode.Add_2
                     ' 何もしない
                 Case Else
                     ' Edit modes pass the loaded record's DATA_NO to the total lookups. Add and

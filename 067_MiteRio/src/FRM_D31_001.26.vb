@@ -115,27 +115,27 @@ Partial Public Class FRM_D31_001
 
 				' Excluded rows add no purchase quantity, but they still reach the remainder
 				' blocks below.
-				blJogai = SpdComm.GetCellValue_Boolean(spd1_Main, R + m_SpdInfo.Fld(SpdMainFld.JogaiFl).Dan, m_SpdInfo.Fld(SpdMainFld.JogaiFl).Retu)
-				SirJigLotJyoutai = SpdComm.GetCellValue_String(spd1_Main, R + m_SpdInfo.Fld(SpdMainFld.SirJigLotJyoutai).Dan, m_SpdInfo.Fld(SpdMainFld.SirJigLotJyoutai).Retu)
-				MeiSeq = SpdComm.GetCellValue_Integer(spd1_Main, R + m_SpdInfo.Fld(SpdMainFld.MeiSeq).Dan, m_SpdInfo.Fld(SpdMainFld.MeiSeq).Retu)
-				Sir_DataNo = SpdComm.GetCellValue_Integer(spd1_Main, R + m_SpdInfo.Fld(SpdMainFld.SirDataNo).Dan, m_SpdInfo.Fld(SpdMainFld.SirDataNo).Retu)
-				Sir_MeiSeq = SpdComm.GetCellValue_Integer(spd1_Main, R + m_SpdInfo.Fld(SpdMainFld.SirMeiSeq).Dan, m_SpdInfo.Fld(SpdMainFld.SirMeiSeq).Retu)
-				SirNyuuka_FL = CType(SpdComm.GetCellValue_Integer(spd1_Main, R + m_SpdInfo.Fld(SpdMainFld.SirNyuukaFl).Dan, m_SpdInfo.Fld(SpdMainFld.SirNyuukaFl).Retu), FKDef.genmNyuukaFl)
-				stSoukoCd = SpdComm.GetCellValue_String(spd1_Main, R + m_SpdInfo.Fld(SpdMainFld.SirSoukoCd).Dan, m_SpdInfo.Fld(SpdMainFld.SirSoukoCd).Retu)
-				stHinCd = SpdComm.GetCellValue_String(spd1_Main, R + m_SpdInfo.Fld(SpdMainFld.SirHinCd).Dan, m_SpdInfo.Fld(SpdMainFld.SirHinCd).Retu)
-				Sunpou_1 = SpdComm.GetCellValue_Decimal(spd1_Main, R + m_SpdInfo.Fld(SpdMainFld.Sunpou1).Dan, m_SpdInfo.Fld(SpdMainFld.Sunpou1).Retu)
-				Sunpou_2 = SpdComm.GetCellValue_Decimal(spd1_Main, R + m_SpdInfo.Fld(SpdMainFld.Sunpou2).Dan, m_SpdInfo.Fld(SpdMainFld.Sunpou2).Retu)
-				Sunpou_3 = SpdComm.GetCellValue_Decimal(spd1_Main, R + m_SpdInfo.Fld(SpdMainFld.Sunpou3).Dan, m_SpdInfo.Fld(SpdMainFld.Sunpou3).Retu)
-				Sunpou_4 = SpdComm.GetCellValue_Decimal(spd1_Main, R + m_SpdInfo.Fld(SpdMainFld.Sunpou4).Dan, m_SpdInfo.Fld(SpdMainFld.Sunpou4).Retu)
-				Sir_Insu = SpdComm.GetCellValue_Decimal(spd1_Main, R + m_SpdInfo.Fld(SpdMainFld.SirSirInsu).Dan, m_SpdInfo.Fld(SpdMainFld.SirSirInsu).Retu)
-				Sir_Jur = SpdComm.GetCellValue_Decimal(spd1_Main, R + m_SpdInfo.Fld(SpdMainFld.SirSirJur).Dan, m_SpdInfo.Fld(SpdMainFld.SirSirJur).Retu)
-				stNoukiYmd = SpdComm.GetCellValue_Date(spd1_Main, R + m_SpdInfo.Fld(SpdMainFld.SirNouki).Dan, m_SpdInfo.Fld(SpdMainFld.SirNouki).Retu)
-				Htu_Insu = SpdComm.GetCellValue_Decimal(spd1_Main, R + m_SpdInfo.Fld(SpdMainFld.HtuInsu).Dan, m_SpdInfo.Fld(SpdMainFld.HtuInsu).Retu)
-				Htu_Jur = SpdComm.GetCellValue_Decimal(spd1_Main, R + m_SpdInfo.Fld(SpdMainFld.HtuJur).Dan, m_SpdInfo.Fld(SpdMainFld.HtuJur).Retu)
-				SirSetuSuuryou_FL = SpdComm.GetCellValue_Integer(spd1_Main, R + m_SpdInfo.Fld(SpdMainFld.SirSetuSurFl).Dan, m_SpdInfo.Fld(SpdMainFld.SirSetuSurFl).Retu)
-				SirSetuSurEnd_Insu = SpdComm.GetCellValue_Decimal(spd1_Main, R + m_SpdInfo.Fld(SpdMainFld.ZenSetuZanIns).Dan, m_SpdInfo.Fld(SpdMainFld.ZenSetuZanIns).Retu)
-				SirSetuSurEnd_Jur = SpdComm.GetCellValue_Decimal(spd1_Main, R + m_SpdInfo.Fld(SpdMainFld.ZenSetuZanJur).Dan, m_SpdInfo.Fld(SpdMainFld.ZenSetuZanJur).Retu)
-				SirSurKanriKbn = CType(SpdComm.GetCellValue_Integer(spd1_Main, R + m_SpdInfo.Fld(SpdMainFld.SirSurKanriKbn).Dan, m_SpdInfo.Fld(SpdMainFld.SirSurKanriKbn).Retu), FKDef.genmSurKanriKbn)
+				blJogai = SpdComm.GetCellValue_Boolean(spd1_Main, R + m_SpdInfo.Fld(fldId.DelChk).Dan, m_SpdInfo.Fld(fldId.DelChk).Retu)
+				SirJigLotJyoutai = SpdComm.GetCellValue_String(spd1_Main, R + m_SpdInfo.Fld(fldId.DENKU_CD).Dan, m_SpdInfo.Fld(fldId.DENKU_CD).Retu)
+				MeiSeq = SpdComm.GetCellValue_Integer(spd1_Main, R + m_SpdInfo.Fld(fldId.MEI_SEQ).Dan, m_SpdInfo.Fld(fldId.MEI_SEQ).Retu)
+				Sir_DataNo = SpdComm.GetCellValue_Integer(spd1_Main, R + m_SpdInfo.Fld(fldId.HDATA_NO).Dan, m_SpdInfo.Fld(fldId.HDATA_NO).Retu)
+				Sir_MeiSeq = SpdComm.GetCellValue_Integer(spd1_Main, R + m_SpdInfo.Fld(fldId.HMEI_SEQ).Dan, m_SpdInfo.Fld(fldId.HMEI_SEQ).Retu)
+				SirNyuuka_FL = CType(SpdComm.GetCellValue_Integer(spd1_Main, R + m_SpdInfo.Fld(fldId.NYUUKA_FL).Dan, m_SpdInfo.Fld(fldId.NYUUKA_FL).Retu), FKDef.genmNyuukaFl)
+				stSoukoCd = SpdComm.GetCellValue_String(spd1_Main, R + m_SpdInfo.Fld(fldId.SOUKO_CD).Dan, m_SpdInfo.Fld(fldId.SOUKO_CD).Retu)
+				stHinCd = SpdComm.GetCellValue_String(spd1_Main, R + m_SpdInfo.Fld(fldId.HIN_CD).Dan, m_SpdInfo.Fld(fldId.HIN_CD).Retu)
+				Sunpou_1 = SpdComm.GetCellValue_Decimal(spd1_Main, R + m_SpdInfo.Fld(fldId.SUNPOU_1).Dan, m_SpdInfo.Fld(fldId.SUNPOU_1).Retu)
+				Sunpou_2 = SpdComm.GetCellValue_Decimal(spd1_Main, R + m_SpdInfo.Fld(fldId.SUNPOU_2).Dan, m_SpdInfo.Fld(fldId.SUNPOU_2).Retu)
+				Sunpou_3 = SpdComm.GetCellValue_Decimal(spd1_Main, R + m_SpdInfo.Fld(fldId.SUNPOU_3).Dan, m_SpdInfo.Fld(fldId.SUNPOU_3).Retu)
+				Sunpou_4 = SpdComm.GetCellValue_Decimal(spd1_Main, R + m_SpdInfo.Fld(fldId.SUNPOU_4).Dan, m_SpdInfo.Fld(fldId.SUNPOU_4).Retu)
+				Sir_Insu = SpdComm.GetCellValue_Decimal(spd1_Main, R + m_SpdInfo.Fld(fldId.INSU).Dan, m_SpdInfo.Fld(fldId.INSU).Retu)
+				Sir_Jur = SpdComm.GetCellValue_Decimal(spd1_Main, R + m_SpdInfo.Fld(fldId.JUR).Dan, m_SpdInfo.Fld(fldId.JUR).Retu)
+				stNoukiYmd = SpdComm.GetCellValue_Date(spd1_Main, R + m_SpdInfo.Fld(fldId.HMeiNoukiYmd).Dan, m_SpdInfo.Fld(fldId.HMeiNoukiYmd).Retu)
+				Htu_Insu = SpdComm.GetCellValue_Decimal(spd1_Main, R + m_SpdInfo.Fld(fldId.HtuInsu).Dan, m_SpdInfo.Fld(fldId.HtuInsu).Retu)
+				Htu_Jur = SpdComm.GetCellValue_Decimal(spd1_Main, R + m_SpdInfo.Fld(fldId.HtuJur).Dan, m_SpdInfo.Fld(fldId.HtuJur).Retu)
+				SirSetuSuuryou_FL = SpdComm.GetCellValue_Integer(spd1_Main, R + m_SpdInfo.Fld(fldId.NyuukaCnt_Other).Dan, m_SpdInfo.Fld(fldId.NyuukaCnt_Other).Retu)
+				SirSetuSurEnd_Insu = SpdComm.GetCellValue_Decimal(spd1_Main, R + m_SpdInfo.Fld(fldId.NyuukaInsu_Other).Dan, m_SpdInfo.Fld(fldId.NyuukaInsu_Other).Retu)
+				SirSetuSurEnd_Jur = SpdComm.GetCellValue_Decimal(spd1_Main, R + m_SpdInfo.Fld(fldId.NyuukaJur_Other).Dan, m_SpdInfo.Fld(fldId.NyuukaJur_Other).Retu)
+				SirSurKanriKbn = CType(SpdComm.GetCellValue_Integer(spd1_Main, R + m_SpdInfo.Fld(fldId.Hin_SUR_KANRI_KBN).Dan, m_SpdInfo.Fld(fldId.Hin_SUR_KANRI_KBN).Retu), FKDef.genmSurKanriKbn)
 
 				'----------------------------------------------------------------------
 				'　倉庫、品種　が処理対象条件を満たしていること かつ　修正行　以外
@@ -144,8 +144,8 @@ Partial Public Class FRM_D31_001
 
 					' Only non-excluded rows of the requested warehouse and item, whose lot state
 					' is not one of the three listed, add a purchase row.
-					Sir_Insu = SpdComm.GetCellValue_Decimal(spd1_Main, R + m_SpdInfo.Fld(SpdMainFld.SirSirInsu).Dan, m_SpdInfo.Fld(SpdMainFld.SirSirInsu).Retu)
-					Sir_Jur = SpdComm.GetCellValue_Decimal(spd1_Main, R + m_SpdInfo.Fld(SpdMainFld.SirSirJur).Dan, m_SpdInfo.Fld(SpdMainFld.SirSirJur).Retu)
+					Sir_Insu = SpdComm.GetCellValue_Decimal(spd1_Main, R + m_SpdInfo.Fld(fldId.INSU).Dan, m_SpdInfo.Fld(fldId.INSU).Retu)
+					Sir_Jur = SpdComm.GetCellValue_Decimal(spd1_Main, R + m_SpdInfo.Fld(fldId.JUR).Dan, m_SpdInfo.Fld(fldId.JUR).Retu)
 
 					'-----------------------------------
 					'　仕入数量　をデータテーブルに設定する

@@ -86,7 +86,7 @@ Partial Public Class FRM_D31_001
             ' against the new entry.
             Select Case m_Mode
 
-                Case MyMode.ModOne, MyMode.DelOne
+                Case MyMode.Edit_2, MyMode.Delete_2
 
                     For i As Integer = 0 To m_SirOld.Bd.Count - 1
 
@@ -136,7 +136,7 @@ Partial Public Class FRM_D31_001
 
             Select Case m_Mode
 
-                Case MyMode.AddOne, MyMode.ModOne
+                Case MyMode.Add_2, MyMode.Edit_2
 
                     Dim LastRow As Integer
 

@@ -21,7 +21,7 @@ Partial Public Class FRM_D31_001
                                         ByRef PO_SelIdx As Integer) As Integer
         ' Stays at the error code unless the picker returns OK, so a cancelled or failed pick and
         ' an exception both return the same value.
-        Dim RtnInt As Integer = CMN_RTN_ERR
+        Dim RtnInt As Integer = C_ERR
         Dim strMsg As String = ""
         Dim tColSyles As FK05.gtypFK05ColStyles = Nothing
         Dim tRows As New List(Of FK05.gtypFK05Data)
@@ -122,14 +122,14 @@ Partial Public Class FRM_D31_001
             End With
             ' Title "発注No" is passed to the picker; a non-OK result exits with RtnInt still at the
             ' error code and no message box.
-            If FK05.ShowSansyo(Me, "発注No", tColSyles, tRows, PO_SelIdx, False) <> CMN_RTN_OK Then GoTo PROC_EXIT
-            RtnInt = CMN_RTN_OK
+            If FK05.ShowSansyo(Me, "発注No", tColSyles, tRows, PO_SelIdx, False) <> C_OK Then GoTo PROC_EXIT
+            RtnInt = C_OK
         Catch ex As Exception
             '位置及びメッセージ取得
             Dim objST As New StackTrace()
             ' The trace is taken here, so the message names this method, not the place where ex
             ' was thrown.
-            Dim objSF As StackFrame = objST.GetFrame(CMN_ZERO)
+            Dim objSF As StackFrame = objST.GetFrame(0)
             '例外エラーメッセージボックス表示
             strMsg = ex.Message() & vbCrLf & vbCrLf & _
                             objSF.GetMethod().ReflectedType.ToString() & vbCrLf & _
@@ -158,7 +158,7 @@ PROC_EXIT:
     ''' <returns></returns>
     Private Function ShowSansyoForJyuNo(ByVal PI_DataLst As List(Of CLS_D06_Jyu.gtypJyuHd), _
                                         ByRef PO_SelIdx As Integer) As Integer
-        Dim RtnInt As Integer = CMN_RTN_ERR
+        Dim RtnInt As Integer = C_ERR
         Dim strMsg As String = ""
         Dim tColSyles As FK05.gtypFK05ColStyles = Nothing
         Dim tRows As New List(Of FK05.gtypFK05Data)
@@ -243,12 +243,12 @@ PROC_EXIT:
                 Next
             End With
             ' A non-OK result, including a cancel, returns the error code without a message.
-            If FK05.ShowSansyo(Me, "受注No", tColSyles, tRows, PO_SelIdx, False) <> CMN_RTN_OK Then GoTo PROC_EXIT
-            RtnInt = CMN_RTN_OK
+            If FK05.ShowSansyo(Me, "受注No", tColSyles, tRows, PO_SelIdx, False) <> C_OK Then GoTo PROC_EXIT
+            RtnInt = C_OK
         Catch ex As Exception
             '位置及びメッセージ取得
             Dim objST As New StackTrace()
-            Dim objSF As StackFrame = objST.GetFrame(CMN_ZERO)
+            Dim objSF As StackFrame = objST.GetFrame(0)
             '例外エラーメッセージボックス表示
             strMsg = ex.Message() & vbCrLf & vbCrLf & _
                             objSF.GetMethod().ReflectedType.ToString() & vbCrLf & _

@@ -129,9 +129,9 @@ Partial Public Class FRM_D31_001
 
             spd1_Main.RowCount = 0
 
-            MDL_Main.g_Settei.Initialize()
+            MDL_D31_Main.g_Settei.Initialize()
             ReadUnyo_Settei()
-            ChangeFromSettei_FontSize(MDL_Main.g_Settei.FromFontSize)
+            ChangeFromSettei_FontSize(MDL_D31_Main.g_Settei.FromFontSize)
 
             nRet = ShrinkHeaderPanel(sErrMsg)
             If nRet <> 0 Then
@@ -305,7 +305,7 @@ Partial Public Class FRM_D31_001
             ' These close the lookup windows this screen may have opened.
             FK03Sir.EndSansyo()
             FK03Htu.EndSansyo()
-            FK03Jyu.EndSansyo()
+            OrderLookup.EndSansyo()
             FK03HtuMei.EndSansyo()
             FK03JyuMei.EndSansyo()
 

@@ -97,16 +97,16 @@ Partial Public Class FRM_D31_001
             objSQL.AppendLine(" ISNULL(M52.SYOKEIHI_FL, 0) AS Hin_SYOKEIHI_FL, ")
             ' These defaults apply when the item has no M52 row, so an item missing from the
             ' master still reads with ordinary settings.
-            objSQL.AppendLine(" ISNULL(M52.JUR_HSU_FL, " & genmJurHsuFl.Genka & ") AS Hin_JUR_HSU_FL, ")
-            objSQL.AppendLine(" ISNULL(M52.LOT_FL, " & genmLotFl.Futuu & ") AS Hin_LOT_FL, ")
+            objSQL.AppendLine(" ISNULL(M52.JUR_HSU_FL, " & genmJurHsuFl.MarumeJis & ") AS Hin_JUR_HSU_FL, ")
+            objSQL.AppendLine(" ISNULL(M52.LOT_FL, " & genmLotFl.Normal & ") AS Hin_LOT_FL, ")
             objSQL.AppendLine(" ISNULL(M52.KAZEI_SIRCD, '') AS Hin_KAZEI_SIRCD, ")
-            objSQL.AppendLine(" ISNULL(M52.ZAIKO_YOUHI, " & genmZaikoYouhi.Futuu & ") AS Hin_ZAIKO_YOUHI, ")
-            objSQL.AppendLine(" ISNULL(M52.SUR_KANRI_KBN, " & genmSurKanriKbn.Futuu & ") AS Hin_SUR_KANRI_KBN, ")
+            objSQL.AppendLine(" ISNULL(M52.ZAIKO_YOUHI, " & genmZaikoYouhi.NotNeed & ") AS Hin_ZAIKO_YOUHI, ")
+            objSQL.AppendLine(" ISNULL(M52.SUR_KANRI_KBN, " & genmSurKanriKbn.KanriSur & ") AS Hin_SUR_KANRI_KBN, ")
             ' M11, M67 and M12 are reached through M52, so a missing item row also yields 0 or the
             ' default for these three.
             objSQL.AppendLine(" ISNULL(M11.HIJYU, 0) AS Kou_HIJYU, ")
             objSQL.AppendLine(" ISNULL(M67.METUKE, 0) AS Hyo_METUKE, ")
-            objSQL.AppendLine(" ISNULL(M12.JUR_KEI_FL, " & genmJurKeiFl.Futuu & ") AS Kei_JUR_KEI_FL, ")
+            objSQL.AppendLine(" ISNULL(M12.JUR_KEI_FL, " & genmJurKeiFl.NotNeed & ") AS Kei_JUR_KEI_FL, ")
             ' 0 means the order line has no linked D07 line.
             objSQL.AppendLine(" ISNULL(D07.LINE_NO, 0) AS JLINE_NO ")
             objSQL.AppendLine("FROM ")
@@ -156,7 +156,7 @@ Partial Public Class FRM_D31_001
             objSQL.AppendLine(" D22.DENKU_CD In ('010', '020', '012', '022', '013', '023') AND ")
             ' Lines already fully received are excluded and also read as not found, so a completed
             ' line cannot be loaded for receiving again.
-            objSQL.AppendLine(" D22.NYUUKA_FL <> " & genmNyuukaFl.Kannryou & " AND ")
+            objSQL.AppendLine(" D22.NYUUKA_FL <> " & genmNyuukaFl.All & " AND ")
             objSQL.AppendLine(" D22.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' ")
             ' This list must name every non-aggregated column in the SELECT. A column added above
             ' must be added here too, or the query fails.

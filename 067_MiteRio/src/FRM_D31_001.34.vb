@@ -122,7 +122,7 @@ Partial Public Class FRM_D31_001
                     End If
                 Else
                     '個口入力がON
-                    If PI_MeiHLineNoInput.Hin_LOT_FL = FKDef.genmLotFl.OFF Then
+                    If PI_MeiHLineNoInput.Hin_LOT_FL = FKDef.genmLotFl.Normal Then
                         '商品マスタLOT管理がOFFの時、伝票明細の保管場所コードに在庫マスタの保管場所コードを設定する。
                         If gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                             '保管場所使用区分が『可』の時

@@ -728,7 +728,7 @@ Partial Public Class FRM_D31_001
 
         ' Enter never looks up the sales order. The lookup happens in txtJyuNo_Validating when
         ' focus leaves, or through F4/Space.
-        Dim clsFK03Ret As New List(Of gtypFK03Jyu)
+        Dim clsFK03Ret As New List(Of OrderRecord)
         Dim nRet As Integer
 
         Select Case e.KeyCode
@@ -753,11 +753,11 @@ Partial Public Class FRM_D31_001
                     e.Handled = True
 
                     '検索を行う
-                    nRet = FK03Jyu.ShowSansyo(Me, clsFK03Ret,
-                                            FK03Jyu.genmFK03InitialCond_SyukkaFl.Any,
+                    nRet = OrderLookup.ShowSansyo(Me, clsFK03Ret,
+                                            OrderLookup.genmFK03InitialCond_SyukkaFl.Any,
                                             False,
                                             FK01.FK01_Kengen_CanUse(m_nKyokaKbn_JyuDsp) And FK01.FK01_Kengen_CanSyokai(m_nKyokaKbn_JyuDsp),
-                                            FK03Jyu.genmFK03JyuInitialCond_LogData.OutOfUse,
+                                            OrderLookup.genmFK03JyuInitialCond_LogData.OutOfUse,
                                             False)
                     Call FK01.FK01_FncToTopGamen(Me.Handle, "")
 

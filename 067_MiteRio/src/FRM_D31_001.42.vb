@@ -47,7 +47,7 @@ Partial Public Class FRM_D31_001
 				For I_Row = 0 To (I_Row_Max - .DanSuu + 1) Step .DanSuu
 
 					'削除した行か判定。削除した行なら行番号に何もセットしない
-					Bl_DeleteRow = SpdComm.GetCellValue_Boolean(spd1_Main, I_Row + .Fld(C_DAN_CTL).Dan, .Fld(C_DAN_CTL).Retu)
+					Bl_DeleteRow = SpdComm.GetCellValue_Boolean(spd1_Main, I_Row + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu)
 
 					' Deleted records get a blank header and use no number, so numbering stays
 					' gap-free. Live, deleted, live shows 1, blank, 2.
@@ -87,7 +87,7 @@ Partial Public Class FRM_D31_001
 	Private Function SpdReplaceDenku_ForGenkakeFlChanging(ByRef PO_ErrMsg As String) As Integer
 
 		' The result starts as an error, so every Exit Function below reports failure.
-		SpdReplaceDenku_ForGenkakeFlChanging = C_ERROR
+		SpdReplaceDenku_ForGenkakeFlChanging = C_ERR
 
 		Try
 
@@ -104,7 +104,7 @@ Partial Public Class FRM_D31_001
 
 				For I_Row = 0 To I_Row_LastData - .DanSuu + 1 Step .DanSuu
 
-					S_Denku_CD = SpdComm.GetCellValue_String(spd1_Main, I_Row + .Fld(C_DAN_DENKU_CD).Dan, .Fld(C_DAN_DENKU_CD).Retu)
+					S_Denku_CD = SpdComm.GetCellValue_String(spd1_Main, I_Row + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
 
 					' Each pair maps to its 12x code when GENKAKE_FL is Cash and to its 11x code
 					' for any other value. 114 and 190 are kept as they are.
@@ -167,9 +167,9 @@ Partial Public Class FRM_D31_001
 					End If
 
 					'伝区コード
-					SpdComm.SetCellValue_String(spd1_Main, I_Row + .Fld(C_DAN_DENKU_CD).Dan, .Fld(C_DAN_DENKU_CD).Retu, S_Denku_CD, False)
+					SpdComm.SetCellValue_String(spd1_Main, I_Row + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu, S_Denku_CD, False)
 					'伝区摘要
-					SpdComm.SetCellValue_String(spd1_Main, I_Row + .Fld(C_DAN_DENKU_SEK).Dan, .Fld(C_DAN_DENKU_SEK).Retu, m_DenkuSir(I_DenkuIdx).DENKU_RM, False)
+					SpdComm.SetCellValue_String(spd1_Main, I_Row + .Fld(fldId.DENKU_RM).Dan, .Fld(fldId.DENKU_RM).Retu, m_DenkuSir(I_DenkuIdx).DENKU_RM, False)
 
 
 				Next
@@ -196,7 +196,7 @@ Partial Public Class FRM_D31_001
 	''' </summary>
 	Private Function SpdChangeSouko_AllLine(ByRef PO_ChgCnt_GTankaKbn As Integer, ByRef PO_ErrMsg As String) As Integer
 
-		SpdChangeSouko_AllLine = C_ERROR
+		SpdChangeSouko_AllLine = C_ERR
 
 		Try
 
@@ -227,17 +227,17 @@ Partial Public Class FRM_D31_001
 				For I_Row = 0 To I_Row_LastData - .DanSuu + 1 Step .DanSuu
 
 					'伝区の文字列
-					S_Denku_Retu = SpdComm.GetCellValue_String(spd1_Main, I_Row + .Fld(C_DAN_DENKU).Dan, .Fld(C_DAN_DENKU).Retu)
+					S_Denku_Retu = SpdComm.GetCellValue_String(spd1_Main, I_Row + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
 					'ロットフラグを内部変数に保持
-					I_LotFl = SpdComm.GetCellValue_Integer(spd1_Main, I_Row + .Fld(C_DAN_LOTFL).Dan, .Fld(C_DAN_LOTFL).Retu)
+					I_LotFl = SpdComm.GetCellValue_Integer(spd1_Main, I_Row + .Fld(fldId.Hin_LOT_FL).Dan, .Fld(fldId.Hin_LOT_FL).Retu)
 
 					' Lot number and date are cleared only on records that have a slip type and
 					' use lots.
 					If S_Denku_Retu.Trim <> "" Then
-						If I_LotFl <> FKCON.FK_LOTFL_NONE Then
+						If I_LotFl <> FKDef.genmLotFl.Normal Then
 							'伝区が入力されている行のロット№と滞繰日をクリア
-							Call SpdComm.SetCellValue_String(spd1_Main, I_Row + .Fld(C_DAN_LotNo).Dan, .Fld(C_DAN_LotNo).Retu, "", False)
-							Call SpdComm.SetCellValue_String(spd1_Main, I_Row + .Fld(C_DAN_TAICHODATE).Dan, .Fld(C_DAN_TAICHODATE).Retu, "", False)
+							Call SpdComm.SetCellValue_String(spd1_Main, I_Row + .Fld(fldId.LOT_NO).Dan, .Fld(fldId.LOT_NO).Retu, "", False)
+							Call SpdComm.SetCellValue_String(spd1_Main, I_Row + .Fld(fldId.LOT_RENBAN).Dan, .Fld(fldId.LOT_RENBAN).Retu, "", False)
 						End If
 					End If
 
@@ -249,7 +249,7 @@ Partial Public Class FRM_D31_001
 					' up non-editable.
 					Call SpdSetCellState_OneLine(I_Row)
 
-					SpdComm.SetCellState_Editable(spd1_Main, I_Row + .Fld(C_DAN_DisplaySet).Dan, .Fld(C_DAN_DisplaySet).Retu, False, Nothing)
+					SpdComm.SetCellState_Editable(spd1_Main, I_Row + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, False, Nothing)
 
 				Next
 
@@ -280,7 +280,7 @@ Partial Public Class FRM_D31_001
 	''' <returns></returns>
 	Private Function RefreshTotal(Optional ByVal PI_FirstRow As Integer = -1) As Integer
 
-		RefreshTotal = C_ERROR
+		RefreshTotal = C_ERR
 
 		Dim Er As String = ""
 
@@ -330,19 +330,19 @@ Partial Public Class FRM_D31_001
 				For I_Row = 0 To I_Row_Max - .DanSuu + 1 Step .DanSuu
 
 					'削除した行判定
-					Bl_DeleteRow = SpdComm.GetCellValue_Boolean(spd1_Main, I_Row + .Fld(C_DAN_CTL).Dan, .Fld(C_DAN_CTL).Retu)
-					S_Denku = SpdComm.GetCellValue_String(spd1_Main, I_Row + .Fld(C_DAN_DENKU_CD).Dan, .Fld(C_DAN_DENKU_CD).Retu)
+					Bl_DeleteRow = SpdComm.GetCellValue_Boolean(spd1_Main, I_Row + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu)
+					S_Denku = SpdComm.GetCellValue_String(spd1_Main, I_Row + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
 
 					If Bl_DeleteRow = False Then
-						I_DataNo = SpdComm.GetCellValue_Integer(spd1_Main, I_Row + .Fld(C_DAN_DATANO).Dan, .Fld(C_DAN_DATANO).Retu)
-						I_MeiSeq = SpdComm.GetCellValue_Integer(spd1_Main, I_Row + .Fld(C_DAN_MEI_SEQ).Dan, .Fld(C_DAN_MEI_SEQ).Retu)
+						I_DataNo = SpdComm.GetCellValue_Integer(spd1_Main, I_Row + .Fld(fldId.HDATA_NO).Dan, .Fld(fldId.HDATA_NO).Retu)
+						I_MeiSeq = SpdComm.GetCellValue_Integer(spd1_Main, I_Row + .Fld(fldId.HMEI_SEQ).Dan, .Fld(fldId.HMEI_SEQ).Retu)
 						Cur_Insu = SpdComm.GetCellValue_Decimal(spd1_Main, I_Row + .Fld(20).Dan, .Fld(20).Retu)
-						Cur_Kin = SpdComm.GetCellValue_Decimal(spd1_Main, I_Row + .Fld(C_DAN_KINGAKU).Dan, .Fld(C_DAN_KINGAKU).Retu)
-						I_KazeiKbn = SpdComm.GetCellValue_Integer(spd1_Main, I_Row + .Fld(C_DAN_KazeiKbn).Dan, .Fld(C_DAN_KazeiKbn).Retu)
-						Cur_Zei = SpdComm.GetCellValue_Decimal(spd1_Main, I_Row + .Fld(C_DAN_Zei_OFF).Dan, .Fld(C_DAN_Zei_OFF).Retu)
-						Cur_Shinkoku_ZEI = SpdComm.GetCellValue_Decimal(spd1_Main, I_Row + .Fld(C_DAN_ShinkokuZEI).Dan, .Fld(C_DAN_ShinkokuZEI).Retu)
-						S_BunruiCd = SpdComm.GetCellValue_String(spd1_Main, I_Row + .Fld(C_DAN_BUNRUI_CD).Dan, .Fld(C_DAN_BUNRUI_CD).Retu)
-						S_SagyouCd = SpdComm.GetCellValue_String(spd1_Main, I_Row + .Fld(C_DAN_SAGYOU_CD).Dan, .Fld(C_DAN_SAGYOU_CD).Retu)
+						Cur_Kin = SpdComm.GetCellValue_Decimal(spd1_Main, I_Row + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu)
+						I_KazeiKbn = SpdComm.GetCellValue_Integer(spd1_Main, I_Row + .Fld(fldId.ZEIRIT).Dan, .Fld(fldId.ZEIRIT).Retu)
+						Cur_Zei = SpdComm.GetCellValue_Decimal(spd1_Main, I_Row + .Fld(fldId.ZEIOFF).Dan, .Fld(fldId.ZEIOFF).Retu)
+						Cur_Shinkoku_ZEI = SpdComm.GetCellValue_Decimal(spd1_Main, I_Row + .Fld(fldId.ZEI).Dan, .Fld(fldId.ZEI).Retu)
+						S_BunruiCd = SpdComm.GetCellValue_String(spd1_Main, I_Row + .Fld(fldId.KAZEI_CD).Dan, .Fld(fldId.KAZEI_CD).Retu)
+						S_SagyouCd = SpdComm.GetCellValue_String(spd1_Main, I_Row + .Fld(fldId.KAZEI_RM).Dan, .Fld(fldId.KAZEI_RM).Retu)
 
 						'データを集計する
 						m_BdTotal.LineCnt += 1
@@ -357,7 +357,7 @@ Partial Public Class FRM_D31_001
 							Case "110", "111", "112", "113"
 								'計上伝票のみの情報をカウントする
 								m_BdTotal.Kake_LineCnt += 1
-								If I_KazeiKbn <> FKCON.FK_KAZEIKBN_HIKAZEI Then
+								If I_KazeiKbn <> 0 Then
 									m_BdTotal.Kake_LineCnt_Kazei += 1
 								End If
 								m_BdTotal.Kake_KIN += Cur_Kin       '掛金額
@@ -366,7 +366,7 @@ Partial Public Class FRM_D31_001
 
 							Case "114"
 								m_BdTotal.Syokeihi_LineCnt += 1  '消耗品計上件数
-								If I_KazeiKbn <> FKCON.FK_KAZEIKBN_HIKAZEI Then
+								If I_KazeiKbn <> 0 Then
 									m_BdTotal.Syokeihi_LineCnt_Kazei += 1
 								End If
 								m_BdTotal.Syokeihi_KIN += Cur_Kin       '消耗品計上金額
@@ -407,13 +407,13 @@ Partial Public Class FRM_D31_001
 				For I_Row = 0 To I_Row_Max - .DanSuu + 1 Step .DanSuu
 
 					'削除した行は無視
-					Bl_DeleteRow = SpdComm.GetCellValue_Boolean(spd1_Main, I_Row + .Fld(C_DAN_CTL).Dan, .Fld(C_DAN_CTL).Retu)
+					Bl_DeleteRow = SpdComm.GetCellValue_Boolean(spd1_Main, I_Row + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu)
 
 					If Bl_DeleteRow = False Then
 
 						'仕入伝票No、仕入明細NO
-						I_DataNo = SpdComm.GetCellValue_Integer(spd1_Main, I_Row + .Fld(C_DAN_DataNo).Dan, .Fld(C_DAN_DataNo).Retu)
-						I_MeiSeq = SpdComm.GetCellValue_Integer(spd1_Main, I_Row + .Fld(C_DAN_MEI_SEQ).Dan, .Fld(C_DAN_MEI_SEQ).Retu)
+						I_DataNo = SpdComm.GetCellValue_Integer(spd1_Main, I_Row + .Fld(fldId.HDATA_NO).Dan, .Fld(fldId.HDATA_NO).Retu)
+						I_MeiSeq = SpdComm.GetCellValue_Integer(spd1_Main, I_Row + .Fld(fldId.HMEI_SEQ).Dan, .Fld(fldId.HMEI_SEQ).Retu)
 
 						'入荷情報の数量を元に入荷状況を判定する
 						For r_cnt = 0 To WK_Last_NyuukaInfo.Count() - 1
@@ -439,7 +439,7 @@ Partial Public Class FRM_D31_001
 								End If
 
 								'入荷区分（0 : 未入荷、1 : 一部入荷、2 : 全数入荷）
-								SpdComm.SetCellValue_Integer(spd1_Main, I_Row + .Fld(C_DAN_NYUUKAFL).Dan, .Fld(C_DAN_NYUUKAFL).Retu, I_Flag, False)
+								SpdComm.SetCellValue_Integer(spd1_Main, I_Row + .Fld(fldId.NYUUKA_FL).Dan, .Fld(fldId.NYUUKA_FL).Retu, I_Flag, False)
 
 								Exit For
 
@@ -514,7 +514,7 @@ Partial Public Class FRM_D31_001
 			With m_BdTotal
 
 				' Only the amount total is range-checked; the tax is not included in the check.
-				If .KIN >= C_KIN_MIN AndAlso .KIN <= C_KIN_MAX Then
+				If .KIN >= FKDef.GC_KIN_MIN AndAlso .KIN <= FKDef.GC_KIN_MAX Then
 					'入力額がSpreadColの制約を超えていない
 					IsErrFlg = False
 				End If

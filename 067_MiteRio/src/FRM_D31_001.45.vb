@@ -38,7 +38,7 @@ Partial Public Class FRM_D31_001
             m_SirOld.KousinSiji = CLS_D31_Sir.enmKouSiji.Del
 
             If m_SirOld.DEN_FL = 1 Then
-                strQ &= "入荷伝票発行済みですので、通常は削除すべきではありません。" & C_CRLF & C_CRLF
+                strQ &= "入荷伝票発行済みですので、通常は削除すべきではありません。" & vbCrLf & vbCrLf
             End If
 
             '請求データの締日を取得
@@ -61,11 +61,11 @@ Partial Public Class FRM_D31_001
                         If m_Sihsk.SHA_FL = 1 Then
                             If gunySIHAKYOKA_KBN = genmKyokaKbn.Ari Then
                                 If m_Sihsk.CHU_PRN_FL = 0 Then
-                                    strQ &= strSimYmd & "の支払締切済みです。" & C_CRLF & _
-                                           "（[はい]を押下した場合は、再度" & strSimYmd & "の支払締切処理を行って下さい。）" & C_CRLF & C_CRLF
+                                    strQ &= strSimYmd & "の支払締切済みです。" & vbCrLf & _
+                                           "（[はい]を押下した場合は、再度" & strSimYmd & "の支払締切処理を行って下さい。）" & vbCrLf & vbCrLf
                                 Else
-                                    strQ &= strSimYmd & "の支払締切済み、支払書発行済みです。" & C_CRLF & _
-                                           "（[はい]を押下した場合は、再度" & strSimYmd & "の支払締切処理及び支払書発行を行って下さい。）" & C_CRLF & C_CRLF
+                                    strQ &= strSimYmd & "の支払締切済み、支払書発行済みです。" & vbCrLf & _
+                                           "（[はい]を押下した場合は、再度" & strSimYmd & "の支払締切処理及び支払書発行を行って下さい。）" & vbCrLf & vbCrLf
                                 End If
                             End If
                         Else
@@ -74,11 +74,11 @@ Partial Public Class FRM_D31_001
                             If gunySIHAKYOKA_KBN = genmKyokaKbn.Ari Then
                                 '締切処理したことがあるか不明なので、中締締切済みか否かの判断を行わず、単に代理締切実行の旨を伝達
                                 If m_Sihsk.CHU_PRN_FL = 0 Then
-                                    strQ &= strSimYmd & "の支払締切済みです。" & C_CRLF & _
-                                           "（[はい]を押下した場合は、再度" & strSimYmd & "の支払締切処理を行って下さい。）" & C_CRLF & C_CRLF
+                                    strQ &= strSimYmd & "の支払締切済みです。" & vbCrLf & _
+                                           "（[はい]を押下した場合は、再度" & strSimYmd & "の支払締切処理を行って下さい。）" & vbCrLf & vbCrLf
                                 Else
-                                    strQ &= strSimYmd & "の支払締切済み、支払書未発行です。" & C_CRLF & _
-                                           "（[はい]を押下した場合は、再度" & strSimYmd & "の支払締切処理を行って下さい。）" & C_CRLF & C_CRLF
+                                    strQ &= strSimYmd & "の支払締切済み、支払書未発行です。" & vbCrLf & _
+                                           "（[はい]を押下した場合は、再度" & strSimYmd & "の支払締切処理を行って下さい。）" & vbCrLf & vbCrLf
                                 End If
                             End If
                         End If
@@ -87,11 +87,11 @@ Partial Public Class FRM_D31_001
                     Case Else
                         If gunySIHAKYOKA_KBN = genmKyokaKbn.Ari Then
                             If m_Sihsk.CHU_PRN_FL = 0 Then
-                                strQ &= strSimYmd & "の支払締切済みです。" & C_CRLF & _
-                                       "（[はい]を押下した場合は、再度" & strSimYmd & "の支払締切処理を行って下さい。）" & C_CRLF & C_CRLF
+                                strQ &= strSimYmd & "の支払締切済みです。" & vbCrLf & _
+                                       "（[はい]を押下した場合は、再度" & strSimYmd & "の支払締切処理を行って下さい。）" & vbCrLf & vbCrLf
                             Else
-                                strQ &= strSimYmd & "の支払締切済みです。" & C_CRLF & _
-                                       "（[はい]を押下した場合は、再度" & strSimYmd & "の支払締切処理及び支払書発行を行って下さい。）" & C_CRLF & C_CRLF
+                                strQ &= strSimYmd & "の支払締切済みです。" & vbCrLf & _
+                                       "（[はい]を押下した場合は、再度" & strSimYmd & "の支払締切処理及び支払書発行を行って下さい。）" & vbCrLf & vbCrLf
                             End If
                         End If
                 End Select
@@ -100,13 +100,13 @@ Partial Public Class FRM_D31_001
             ' Any warnings gathered above are shown before the confirmation question in one
             ' dialog.
             If m_SirOld.TENSO_FL = genmTensoFl.Sumi Then
-                strQ &= "転記済みのデータを削除しようとしています。" & C_CRLF
+                strQ &= "転記済みのデータを削除しようとしています。" & vbCrLf
                 If gunyAKAKUROTENKI_KBN = genmAkakuroTenkiKbn.Ari Then
-                    strQ &= "（[はい]を選択した場合は削除前赤伝を発行します。）" & C_CRLF
+                    strQ &= "（[はい]を選択した場合は削除前赤伝を発行します。）" & vbCrLf
                 Else
-                    strQ &= "（[はい]を選択した場合は会計データの削除もして下さい。）" & C_CRLF
+                    strQ &= "（[はい]を選択した場合は会計データの削除もして下さい。）" & vbCrLf
                 End If
-                strQ &= C_CRLF
+                strQ &= vbCrLf
             End If
 
             ' Button2 (No) is the default, so pressing Enter does not delete. Answering No jumps
@@ -142,8 +142,8 @@ Partial Public Class FRM_D31_001
             ' Frame 0 of a new StackTrace is this method, so the message names this method, not
             ' where the exception was thrown.
             Dim sf As StackFrame = st.GetFrame(0)
-            strEM = ex.Message & C_CRLF2 & _
-                    sf.GetMethod.ReflectedType.ToString & C_CRLF & _
+            strEM = ex.Message & vbCrLf & vbCrLf & _
+                    sf.GetMethod.ReflectedType.ToString & vbCrLf & _
                     sf.GetMethod.Name
 
         Finally
@@ -205,46 +205,46 @@ PROC_EXIT:
                         If m_Sihsk.SHA_FL = 1 Then
                             If gunySIHAKYOKA_KBN = genmKyokaKbn.Ari Then
                                 If m_Sihsk.CHU_PRN_FL = 0 Then
-                                    strQ &= strSimYmd & "の支払締切済みです。" & C_CRLF & _
-                                           "（[はい]を押下した場合は、再度" & strSimYmd & "の支払締切処理を行って下さい。）" & C_CRLF & C_CRLF
+                                    strQ &= strSimYmd & "の支払締切済みです。" & vbCrLf & _
+                                           "（[はい]を押下した場合は、再度" & strSimYmd & "の支払締切処理を行って下さい。）" & vbCrLf & vbCrLf
                                 Else
-                                    strQ &= strSimYmd & "の支払締切済み、支払書発行済みです。" & C_CRLF & _
-                                           "（[はい]を押下した場合は、再度" & strSimYmd & "の支払締切処理及び支払書発行を行って下さい。）" & C_CRLF & C_CRLF
+                                    strQ &= strSimYmd & "の支払締切済み、支払書発行済みです。" & vbCrLf & _
+                                           "（[はい]を押下した場合は、再度" & strSimYmd & "の支払締切処理及び支払書発行を行って下さい。）" & vbCrLf & vbCrLf
                                 End If
                             End If
                         Else
                             If gunySIHAKYOKA_KBN = genmKyokaKbn.Ari Then
                                 '締切処理したことがあるか不明なので、中締締切済みか否かの判断を行わず、単に代理締切実行の旨を伝達
                                 If m_Sihsk.CHU_PRN_FL = 0 Then
-                                    strQ &= strSimYmd & "の支払締切済みです。" & C_CRLF & _
-                                           "（[はい]を押下した場合は、再度" & strSimYmd & "の支払締切処理を行って下さい。）" & C_CRLF & C_CRLF
+                                    strQ &= strSimYmd & "の支払締切済みです。" & vbCrLf & _
+                                           "（[はい]を押下した場合は、再度" & strSimYmd & "の支払締切処理を行って下さい。）" & vbCrLf & vbCrLf
                                 Else
-                                    strQ &= strSimYmd & "の支払締切済み、支払書未発行です。" & C_CRLF & _
-                                           "（[はい]を押下した場合は、再度" & strSimYmd & "の支払締切処理を行って下さい。）" & C_CRLF & C_CRLF
+                                    strQ &= strSimYmd & "の支払締切済み、支払書未発行です。" & vbCrLf & _
+                                           "（[はい]を押下した場合は、再度" & strSimYmd & "の支払締切処理を行って下さい。）" & vbCrLf & vbCrLf
                                 End If
                             End If
                         End If
                     Case Else
                         If gunySIHAKYOKA_KBN = genmKyokaKbn.Ari Then
                             If m_Sihsk.CHU_PRN_FL = 0 Then
-                                strQ &= strSimYmd & "の支払締切済みです。" & C_CRLF & _
-                                       "（[はい]を押下した場合は、再度" & strSimYmd & "の支払締切処理を行って下さい。）" & C_CRLF & C_CRLF
+                                strQ &= strSimYmd & "の支払締切済みです。" & vbCrLf & _
+                                       "（[はい]を押下した場合は、再度" & strSimYmd & "の支払締切処理を行って下さい。）" & vbCrLf & vbCrLf
                             Else
-                                strQ &= strSimYmd & "の支払締切済みです。" & C_CRLF & _
-                                       "（[はい]を押下した場合は、再度" & strSimYmd & "の支払締切処理及び支払書発行を行って下さい。）" & C_CRLF & C_CRLF
+                                strQ &= strSimYmd & "の支払締切済みです。" & vbCrLf & _
+                                       "（[はい]を押下した場合は、再度" & strSimYmd & "の支払締切処理及び支払書発行を行って下さい。）" & vbCrLf & vbCrLf
                             End If
                         End If
                 End Select
             End If
 
             If m_SirOld.TENSO_FL = genmTensoFl.Sumi Then
-                strQ &= "転記済みのデータを削除しようとしています。" & C_CRLF
+                strQ &= "転記済みのデータを削除しようとしています。" & vbCrLf
                 If gunyAKAKUROTENKI_KBN = genmAkakuroTenkiKbn.Ari Then
-                    strQ &= "（[はい]を選択した場合は削除前赤伝を発行します。）" & C_CRLF
+                    strQ &= "（[はい]を選択した場合は削除前赤伝を発行します。）" & vbCrLf
                 Else
-                    strQ &= "（[はい]を選択した場合は会計データの削除もして下さい。）" & C_CRLF
+                    strQ &= "（[はい]を選択した場合は会計データの削除もして下さい。）" & vbCrLf
                 End If
-                strQ &= C_CRLF
+                strQ &= vbCrLf
             End If
 
             If MessageBox.Show(strQ & "この伝票を削除してもよろしいですか？", C_GAMEN_NAME, _
@@ -273,8 +273,8 @@ PROC_EXIT:
         Catch ex As Exception
             Dim st As New StackTrace()
             Dim sf As StackFrame = st.GetFrame(0)
-            strEM = ex.Message & C_CRLF2 & _
-                    sf.GetMethod.ReflectedType.ToString & C_CRLF & _
+            strEM = ex.Message & vbCrLf & vbCrLf & _
+                    sf.GetMethod.ReflectedType.ToString & vbCrLf & _
                     sf.GetMethod.Name
 
         Finally
@@ -305,7 +305,7 @@ PROC_EXIT:
     ''' <remarks></remarks>
     Private Function ReadHdControlsToStruct(ByRef PO_ErrMsg As String) As Integer
 
-        ' This stays -255 on every early exit and exception. Only a full pass sets C_NORMAL.
+        ' This stays -255 on every early exit and exception. Only a full pass sets C_OK.
         Dim rtn As Integer = -255
 
         Try
@@ -319,7 +319,7 @@ PROC_EXIT:
                 ' with an empty PO_ErrMsg.
                 If intCalcRtn <> 0 Then
                     If intCalcRtn = -100 Then
-                        PO_ErrMsg = "登録されている販売年度情報の最古の決算期より古い日付を" & C_CRLF & _
+                        PO_ErrMsg = "登録されている販売年度情報の最古の決算期より古い日付を" & vbCrLf & _
                                     "仕入日に入力することはできません。"
                     End If
                     GoTo PROC_EXIT
@@ -431,15 +431,15 @@ PROC_EXIT:
                 End Select
             End With
 
-            rtn = C_NORMAL
-' The label sits inside the Try, so the GoTo above skips setting C_NORMAL and returns -255.
+            rtn = C_OK
+' The label sits inside the Try, so the GoTo above skips setting C_OK and returns -255.
 PROC_EXIT:
 
         Catch ex As Exception
             Dim st As New StackTrace()
             Dim sf As StackFrame = st.GetFrame(0)
-            PO_ErrMsg = ex.Message & C_CRLF2 & _
-                    sf.GetMethod.ReflectedType.ToString & C_CRLF & _
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & _
+                    sf.GetMethod.ReflectedType.ToString & vbCrLf & _
                     sf.GetMethod.Name
         End Try
 

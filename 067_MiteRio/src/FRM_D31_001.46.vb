@@ -85,7 +85,7 @@ Partial Public Class FRM_D31_001
 
                     '開始ポイントチェック
                     '■明細SEQ
-                    Dim iMeiSeq As Integer = GetCellValue_Integer(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.MEI_SEQ).Dan), spdListInfo.Fld(GRID_COL.MEI_SEQ).Retu)
+                    Dim iMeiSeq As Integer = GetCellValue_Integer(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.MEI_SEQ).Dan), spdListInfo.Fld(fldId.MEI_SEQ).Retu)
 
                     '送り状画面情報の現在ポイント(index)をsparadeの明細SEQを元に取得
                     '※明細SEQ = 明細ID
@@ -117,7 +117,7 @@ Partial Public Class FRM_D31_001
 
                     ' DelChk is read here because the update flag at the end of the loop depends
                     ' on it.
-                    SirBd_Old.DelChk = GetCellValue_Boolean(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.DelChk).Dan), spdListInfo.Fld(GRID_COL.DelChk).Retu)
+                    SirBd_Old.DelChk = GetCellValue_Boolean(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.DelChk).Dan), spdListInfo.Fld(fldId.DelChk).Retu)
                     ' The line number sits in the row header of the block's first row, not in a
                     ' data cell. Non-numeric text, including a blank, gives 0.
                     Dim pCell As Cell = spd1_Main.RowHeader.Cells(Thread_Index, 0)
@@ -129,109 +129,109 @@ Partial Public Class FRM_D31_001
 
                     pCell = Nothing
                     '-------------------------------
-                    SirBd_Old.HDATA_NO = GetCellValue_Integer(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.HDATA_NO).Dan), spdListInfo.Fld(GRID_COL.HDATA_NO).Retu)
-                    SirBd_Old.HTU_NO = GetCellValue_String(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.HTU_NO).Dan), spdListInfo.Fld(GRID_COL.HTU_NO).Retu)
-                    SirBd_Old.CNTER_Htu = GetCellValue_Integer(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.CNTER_HTU).Dan), spdListInfo.Fld(GRID_COL.CNTER_HTU).Retu)
-                    SirBd_Old.HMEI_SEQ = GetCellValue_Integer(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.HMEI_SEQ).Dan), spdListInfo.Fld(GRID_COL.HMEI_SEQ).Retu)
-                    SirBd_Old.HLINE_NO = GetCellValue_Integer(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.HLINE_NO).Dan), spdListInfo.Fld(GRID_COL.HLINE_NO).Retu)
-                    SirBd_Old.DENKU_CD = GetCellValue_String(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.DENKU_CD).Dan), spdListInfo.Fld(GRID_COL.DENKU_CD).Retu)
-                    SirBd_Old.DENKU_RM = GetCellValue_String(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.DENKU_RM).Dan), spdListInfo.Fld(GRID_COL.DENKU_RM).Retu)
+                    SirBd_Old.HDATA_NO = GetCellValue_Integer(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.HDATA_NO).Dan), spdListInfo.Fld(fldId.HDATA_NO).Retu)
+                    SirBd_Old.HTU_NO = GetCellValue_String(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.HTU_NO).Dan), spdListInfo.Fld(fldId.HTU_NO).Retu)
+                    SirBd_Old.CNTER_Htu = GetCellValue_Integer(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.HCNTER).Dan), spdListInfo.Fld(fldId.HCNTER).Retu)
+                    SirBd_Old.HMEI_SEQ = GetCellValue_Integer(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.HMEI_SEQ).Dan), spdListInfo.Fld(fldId.HMEI_SEQ).Retu)
+                    SirBd_Old.HLINE_NO = GetCellValue_Integer(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.HLINE_NO).Dan), spdListInfo.Fld(fldId.HLINE_NO).Retu)
+                    SirBd_Old.DENKU_CD = GetCellValue_String(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.DENKU_CD).Dan), spdListInfo.Fld(fldId.DENKU_CD).Retu)
+                    SirBd_Old.DENKU_RM = GetCellValue_String(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.DENKU_RM).Dan), spdListInfo.Fld(fldId.DENKU_RM).Retu)
                     ' TANKA_UPD_FL is taken from the m_DenkuSir entry found by DENKU_CD, not from
                     ' a grid cell. It therefore follows the DENKU_CD shown in the grid.
                     iFind = FK07.FK07_GetDenkuIdx(m_DenkuSir, SirBd_Old.DENKU_CD)
                     SirBd_Old.TANKA_UPD_FL = m_DenkuSir(iFind).TANKA_UPD_FL
-                    SirBd_Old.NYUUKA_FL = CType(GetCellValue_Integer(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.NYUUKA_FL).Dan), spdListInfo.Fld(GRID_COL.NYUUKA_FL).Retu), FKDef.genmNyuukaFl)
-                    SirBd_Old.HIN_CD = GetCellValue_String(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.HIN_CD).Dan), spdListInfo.Fld(GRID_COL.HIN_CD).Retu)
-                    SirBd_Old.SUNPOU_1 = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.SUNPOU_1).Dan), spdListInfo.Fld(GRID_COL.SUNPOU_1).Retu)
-                    SirBd_Old.SUNPOU_2 = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.SUNPOU_2).Dan), spdListInfo.Fld(GRID_COL.SUNPOU_2).Retu)
-                    SirBd_Old.SUNPOU_3 = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.SUNPOU_3).Dan), spdListInfo.Fld(GRID_COL.SUNPOU_3).Retu)
-                    SirBd_Old.SUNPOU_4 = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.SUNPOU_4).Dan), spdListInfo.Fld(GRID_COL.SUNPOU_4).Retu)
-                    SirBd_Old.KOUSA_1_P = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.KOUSA_1_P).Dan), spdListInfo.Fld(GRID_COL.KOUSA_1_P).Retu)
-                    SirBd_Old.KOUSA_1_N = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.KOUSA_1_N).Dan), spdListInfo.Fld(GRID_COL.KOUSA_1_N).Retu)
-                    SirBd_Old.KOUSA_2_P = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.KOUSA_2_P).Dan), spdListInfo.Fld(GRID_COL.KOUSA_2_P).Retu)
-                    SirBd_Old.KOUSA_2_N = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.KOUSA_2_N).Dan), spdListInfo.Fld(GRID_COL.KOUSA_2_N).Retu)
-                    SirBd_Old.KOUSA_3_P = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.KOUSA_3_P).Dan), spdListInfo.Fld(GRID_COL.KOUSA_3_P).Retu)
-                    SirBd_Old.KOUSA_3_N = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.KOUSA_3_N).Dan), spdListInfo.Fld(GRID_COL.KOUSA_3_N).Retu)
-                    SirBd_Old.KOUSA_4_P = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.KOUSA_4_P).Dan), spdListInfo.Fld(GRID_COL.KOUSA_4_P).Retu)
-                    SirBd_Old.KOUSA_4_N = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.KOUSA_4_N).Dan), spdListInfo.Fld(GRID_COL.KOUSA_4_N).Retu)
-                    SirBd_Old.HIN_NM1 = GetCellValue_String(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.HIN_NM1).Dan), spdListInfo.Fld(GRID_COL.HIN_NM1).Retu)
-                    SirBd_Old.KIKAKU = GetCellValue_String(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.KIKAKU).Dan), spdListInfo.Fld(GRID_COL.KIKAKU).Retu)
+                    SirBd_Old.NYUUKA_FL = CType(GetCellValue_Integer(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.NYUUKA_FL).Dan), spdListInfo.Fld(fldId.NYUUKA_FL).Retu), FKDef.genmNyuukaFl)
+                    SirBd_Old.HIN_CD = GetCellValue_String(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.HIN_CD).Dan), spdListInfo.Fld(fldId.HIN_CD).Retu)
+                    SirBd_Old.SUNPOU_1 = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.SUNPOU_1).Dan), spdListInfo.Fld(fldId.SUNPOU_1).Retu)
+                    SirBd_Old.SUNPOU_2 = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.SUNPOU_2).Dan), spdListInfo.Fld(fldId.SUNPOU_2).Retu)
+                    SirBd_Old.SUNPOU_3 = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.SUNPOU_3).Dan), spdListInfo.Fld(fldId.SUNPOU_3).Retu)
+                    SirBd_Old.SUNPOU_4 = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.SUNPOU_4).Dan), spdListInfo.Fld(fldId.SUNPOU_4).Retu)
+                    SirBd_Old.KOUSA_1_P = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.KOUSA_1_P).Dan), spdListInfo.Fld(fldId.KOUSA_1_P).Retu)
+                    SirBd_Old.KOUSA_1_N = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.KOUSA_1_N).Dan), spdListInfo.Fld(fldId.KOUSA_1_N).Retu)
+                    SirBd_Old.KOUSA_2_P = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.KOUSA_2_P).Dan), spdListInfo.Fld(fldId.KOUSA_2_P).Retu)
+                    SirBd_Old.KOUSA_2_N = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.KOUSA_2_N).Dan), spdListInfo.Fld(fldId.KOUSA_2_N).Retu)
+                    SirBd_Old.KOUSA_3_P = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.KOUSA_3_P).Dan), spdListInfo.Fld(fldId.KOUSA_3_P).Retu)
+                    SirBd_Old.KOUSA_3_N = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.KOUSA_3_N).Dan), spdListInfo.Fld(fldId.KOUSA_3_N).Retu)
+                    SirBd_Old.KOUSA_4_P = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.KOUSA_4_P).Dan), spdListInfo.Fld(fldId.KOUSA_4_P).Retu)
+                    SirBd_Old.KOUSA_4_N = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.KOUSA_4_N).Dan), spdListInfo.Fld(fldId.KOUSA_4_N).Retu)
+                    SirBd_Old.HIN_NM1 = GetCellValue_String(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.HIN_NM1).Dan), spdListInfo.Fld(fldId.HIN_NM1).Retu)
+                    SirBd_Old.KIKAKU = GetCellValue_String(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.KIKAKU).Dan), spdListInfo.Fld(fldId.KIKAKU).Retu)
                     ' The SOUKO fields are read only when warehouse use is on. Otherwise they keep
                     ' the loaded or initialized values.
                     If gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
-                        SirBd_Old.SOUKO_CD = GetCellValue_String(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.SOUKO_CD).Dan), spdListInfo.Fld(GRID_COL.SOUKO_CD).Retu)
-                        SirBd_Old.SOUKO_RM = GetCellValue_String(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.SOUKO_RM).Dan), spdListInfo.Fld(GRID_COL.SOUKO_RM).Retu)
+                        SirBd_Old.SOUKO_CD = GetCellValue_String(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.SOUKO_CD).Dan), spdListInfo.Fld(fldId.SOUKO_CD).Retu)
+                        SirBd_Old.SOUKO_RM = GetCellValue_String(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.SOUKO_RM).Dan), spdListInfo.Fld(fldId.SOUKO_RM).Retu)
                     End If
-                    SirBd_Old.LOT_NO = GetCellValue_String(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.LOT_NO).Dan), spdListInfo.Fld(GRID_COL.LOT_NO).Retu)
+                    SirBd_Old.LOT_NO = GetCellValue_String(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.LOT_NO).Dan), spdListInfo.Fld(fldId.LOT_NO).Retu)
                     ' The value is read as text so that a blank or non-numeric cell gives 0
                     ' instead of failing the conversion.
-                    Dim wk As String = GetCellValue_String(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.ROT_RENBAN).Dan), spdListInfo.Fld(GRID_COL.ROT_RENBAN).Retu)
+                    Dim wk As String = GetCellValue_String(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.LOT_RENBAN).Dan), spdListInfo.Fld(fldId.LOT_RENBAN).Retu)
                     If IsNumeric(wk) Then
                         SirBd_Old.LOT_RENBAN = CType(wk, Integer)
                     Else
                         SirBd_Old.LOT_RENBAN = 0
                     End If
-                    SirBd_Old.INSU = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.INSU).Dan), spdListInfo.Fld(GRID_COL.INSU).Retu)
-                    SirBd_Old.SUR_TANI_NM = GetCellValue_String(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.SUR_TANI_NM).Dan), spdListInfo.Fld(GRID_COL.SUR_TANI_NM).Retu)
-                    SirBd_Old.JUR = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.JUR).Dan), spdListInfo.Fld(GRID_COL.JUR).Retu)
-                    SirBd_Old.SIR_NAGASA = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.SIR_NAGASA).Dan), spdListInfo.Fld(GRID_COL.SIR_NAGASA).Retu)
-                    SirBd_Old.SUR = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.SUR).Dan), spdListInfo.Fld(GRID_COL.SUR).Retu)
-                    SirBd_Old.G_TANKA_KBN = GetCellValue_String(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.G_TANKA_KBN).Dan), spdListInfo.Fld(GRID_COL.G_TANKA_KBN).Retu)
-                    SirBd_Old.TANKA = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.TANKA).Dan), spdListInfo.Fld(GRID_COL.TANKA).Retu)
-                    SirBd_Old.KIN = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.KIN).Dan), spdListInfo.Fld(GRID_COL.KIN).Retu)
-                    SirBd_Old.BIKOU = GetCellValue_String(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.BIKOU).Dan), spdListInfo.Fld(GRID_COL.BIKOU).Retu)
-                    SirBd_Old.MILL_NO = GetCellValue_String(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.MILL_NO).Dan), spdListInfo.Fld(GRID_COL.MILL_NO).Retu)
-                    SirBd_Old.JDATA_NO = GetCellValue_Integer(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.JDATA_NO).Dan), spdListInfo.Fld(GRID_COL.JDATA_NO).Retu)
-                    SirBd_Old.JYU_NO = GetCellValue_String(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.JYU_NO).Dan), spdListInfo.Fld(GRID_COL.JYU_NO).Retu)
-                    SirBd_Old.JMEI_SEQ = GetCellValue_Integer(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.JMEI_SEQ).Dan), spdListInfo.Fld(GRID_COL.JMEI_SEQ).Retu)
-                    SirBd_Old.JLINE_NO = GetCellValue_Integer(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.JLINE_NO).Dan), spdListInfo.Fld(GRID_COL.JLINE_NO).Retu)
+                    SirBd_Old.INSU = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.INSU).Dan), spdListInfo.Fld(fldId.INSU).Retu)
+                    SirBd_Old.SUR_TANI_NM = GetCellValue_String(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.SUR_TANI_NM).Dan), spdListInfo.Fld(fldId.SUR_TANI_NM).Retu)
+                    SirBd_Old.JUR = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.JUR).Dan), spdListInfo.Fld(fldId.JUR).Retu)
+                    SirBd_Old.SIR_NAGASA = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.SIR_NAGASA).Dan), spdListInfo.Fld(fldId.SIR_NAGASA).Retu)
+                    SirBd_Old.SUR = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.SUR).Dan), spdListInfo.Fld(fldId.SUR).Retu)
+                    SirBd_Old.G_TANKA_KBN = GetCellValue_String(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.G_TANKA_KBN).Dan), spdListInfo.Fld(fldId.G_TANKA_KBN).Retu)
+                    SirBd_Old.TANKA = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.TANKA).Dan), spdListInfo.Fld(fldId.TANKA).Retu)
+                    SirBd_Old.KIN = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.KIN).Dan), spdListInfo.Fld(fldId.KIN).Retu)
+                    SirBd_Old.BIKOU = GetCellValue_String(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.BIKOU).Dan), spdListInfo.Fld(fldId.BIKOU).Retu)
+                    SirBd_Old.MILL_NO = GetCellValue_String(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.MILL_NO).Dan), spdListInfo.Fld(fldId.MILL_NO).Retu)
+                    SirBd_Old.JDATA_NO = GetCellValue_Integer(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.JDATA_NO).Dan), spdListInfo.Fld(fldId.JDATA_NO).Retu)
+                    SirBd_Old.JYU_NO = GetCellValue_String(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.JYU_NO).Dan), spdListInfo.Fld(fldId.JYU_NO).Retu)
+                    SirBd_Old.JMEI_SEQ = GetCellValue_Integer(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.JMEI_SEQ).Dan), spdListInfo.Fld(fldId.JMEI_SEQ).Retu)
+                    SirBd_Old.JLINE_NO = GetCellValue_Integer(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.JLINE_NO).Dan), spdListInfo.Fld(fldId.JLINE_NO).Retu)
                     ' The check box state is stored as 1 or 0, not as a Boolean.
-                    If GetCellValue_Boolean(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.CHECK_MK).Dan), spdListInfo.Fld(GRID_COL.CHECK_MK).Retu) = True Then
+                    If GetCellValue_Boolean(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.CHECK_MK).Dan), spdListInfo.Fld(fldId.CHECK_MK).Retu) = True Then
                         SirBd_Old.CHECK_MK = 1
                     Else
                         SirBd_Old.CHECK_MK = 0
                     End If
-                    If GetCellValue_Boolean(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.CHOKUSO_FL).Dan), spdListInfo.Fld(GRID_COL.CHOKUSO_FL).Retu) = True Then
+                    If GetCellValue_Boolean(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.CHOKUSO_FL).Dan), spdListInfo.Fld(fldId.CHOKUSO_FL).Retu) = True Then
                         SirBd_Old.CHOKUSO_FL = 1
                     Else
                         SirBd_Old.CHOKUSO_FL = 0
                     End If
-                    SirBd_Old.HIN_SYU_CD = GetCellValue_String(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.HIN_SYU_CD).Dan), spdListInfo.Fld(GRID_COL.HIN_SYU_CD).Retu)
-                    SirBd_Old.HIN_SYU_RM = GetCellValue_String(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.HIN_SYU_RM).Dan), spdListInfo.Fld(GRID_COL.HIN_SYU_RM).Retu)
-                    SirBd_Old.HIN_SYU_BNR = CType(GetCellValue_Integer(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.HIN_SYU_BNR).Dan), spdListInfo.Fld(GRID_COL.HIN_SYU_BNR).Retu), FKDef.genmHinSyuBnr)
-                    SirBd_Old.TANI_JUR = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.TANI_JUR).Dan), spdListInfo.Fld(GRID_COL.TANI_JUR).Retu)
+                    SirBd_Old.HIN_SYU_CD = GetCellValue_String(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.HIN_SYU_CD).Dan), spdListInfo.Fld(fldId.HIN_SYU_CD).Retu)
+                    SirBd_Old.HIN_SYU_RM = GetCellValue_String(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.HIN_SYU_RM).Dan), spdListInfo.Fld(fldId.HIN_SYU_RM).Retu)
+                    SirBd_Old.HIN_SYU_BNR = CType(GetCellValue_Integer(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.HIN_SYU_BNR).Dan), spdListInfo.Fld(fldId.HIN_SYU_BNR).Retu), FKDef.genmHinSyuBnr)
+                    SirBd_Old.TANI_JUR = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.TANI_JUR).Dan), spdListInfo.Fld(fldId.TANI_JUR).Retu)
                     ' This reads the same cell as iMeiSeq, so a matched row keeps its MEI_SEQ and
                     ' a new row stays 0.
-                    SirBd_Old.MEI_SEQ = GetCellValue_Integer(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.MEI_SEQ).Dan), spdListInfo.Fld(GRID_COL.MEI_SEQ).Retu)
-                    SirBd_Old.UDATA_NO = GetCellValue_Integer(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.UDATA_NO).Dan), spdListInfo.Fld(GRID_COL.UDATA_NO).Retu)
-                    SirBd_Old.UMEI_SEQ = GetCellValue_Integer(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.UMEI_SEQ).Dan), spdListInfo.Fld(GRID_COL.UMEI_SEQ).Retu)
-                    SirBd_Old.KAZEI_CD = GetCellValue_String(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.KAZEI_CD).Dan), spdListInfo.Fld(GRID_COL.KAZEI_CD).Retu)
-                    SirBd_Old.KAZEI_RM = GetCellValue_String(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.KAZEI_RM).Dan), spdListInfo.Fld(GRID_COL.KAZEI_RM).Retu)
-                    SirBd_Old.ZEIRIT = GetCellValue_Integer(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.ZEIRIT).Dan), spdListInfo.Fld(GRID_COL.ZEIRIT).Retu)
-                    SirBd_Old.ZEIOFF = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.ZEIOFF).Dan), spdListInfo.Fld(GRID_COL.ZEIOFF).Retu)
-                    SirBd_Old.ZEI = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.ZEI).Dan), spdListInfo.Fld(GRID_COL.ZEI).Retu)
+                    SirBd_Old.MEI_SEQ = GetCellValue_Integer(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.MEI_SEQ).Dan), spdListInfo.Fld(fldId.MEI_SEQ).Retu)
+                    SirBd_Old.UDATA_NO = GetCellValue_Integer(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.UDATA_NO).Dan), spdListInfo.Fld(fldId.UDATA_NO).Retu)
+                    SirBd_Old.UMEI_SEQ = GetCellValue_Integer(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.UMEI_SEQ).Dan), spdListInfo.Fld(fldId.UMEI_SEQ).Retu)
+                    SirBd_Old.KAZEI_CD = GetCellValue_String(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.KAZEI_CD).Dan), spdListInfo.Fld(fldId.KAZEI_CD).Retu)
+                    SirBd_Old.KAZEI_RM = GetCellValue_String(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.KAZEI_RM).Dan), spdListInfo.Fld(fldId.KAZEI_RM).Retu)
+                    SirBd_Old.ZEIRIT = GetCellValue_Integer(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.ZEIRIT).Dan), spdListInfo.Fld(fldId.ZEIRIT).Retu)
+                    SirBd_Old.ZEIOFF = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.ZEIOFF).Dan), spdListInfo.Fld(fldId.ZEIOFF).Retu)
+                    SirBd_Old.ZEI = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.ZEI).Dan), spdListInfo.Fld(fldId.ZEI).Retu)
                     ' IKKATUZEI is reset to 0 on every row, whatever the loaded entry held.
                     SirBd_Old.IKKATUZEI = 0
-                    SirBd_Old.NyuukaCnt_Other = GetCellValue_Integer(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.NyuukaCnt_Other).Dan), spdListInfo.Fld(GRID_COL.NyuukaCnt_Other).Retu)
-                    SirBd_Old.NyuukaInsu_Other = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.NyuukaInsu_Other).Dan), spdListInfo.Fld(GRID_COL.NyuukaInsu_Other).Retu)
-                    SirBd_Old.NyuukaJur_Other = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.NyuukaJur_Other).Dan), spdListInfo.Fld(GRID_COL.NyuukaJur_Other).Retu)
-                    SirBd_Old.NyuukaNagasa_Other = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.NyuukaNagasa_Other).Dan), spdListInfo.Fld(GRID_COL.NyuukaNagasa_Other).Retu)
-                    SirBd_Old.NyuukaKin_Other = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.NyuukaKin_Other).Dan), spdListInfo.Fld(GRID_COL.NyuukaKin_Other).Retu)
-                    SirBd_Old.HMeiNoukiYmd = GetCellValue_Date(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.HMeiNoukiYmd).Dan), spdListInfo.Fld(GRID_COL.HMeiNoukiYmd).Retu)
-                    SirBd_Old.HtuInsu = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.HtuInsu).Dan), spdListInfo.Fld(GRID_COL.HtuInsu).Retu)
-                    SirBd_Old.HtuJur = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.HtuJur).Dan), spdListInfo.Fld(GRID_COL.HtuJur).Retu)
-                    SirBd_Old.HtuNagasa = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.HtuNagasa).Dan), spdListInfo.Fld(GRID_COL.HtuNagasa).Retu)
-                    SirBd_Old.HtuKin = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.HtuKin).Dan), spdListInfo.Fld(GRID_COL.HtuKin).Retu)
-                    SirBd_Old.Hin_JIGYOU_CD = GetCellValue_String(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.Hin_JIGYOU_CD).Dan), spdListInfo.Fld(GRID_COL.Hin_JIGYOU_CD).Retu)
-                    SirBd_Old.Hin_SYOKEIHI_FL = GetCellValue_Integer(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.Hin_SYOKEIHI_FL).Dan), spdListInfo.Fld(GRID_COL.Hin_SYOKEIHI_FL).Retu)
-                    SirBd_Old.Hin_LOT_FL = CType(GetCellValue_Integer(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.Hin_LOT_FL).Dan), spdListInfo.Fld(GRID_COL.Hin_LOT_FL).Retu), FKDef.genmLotFl)
-                    SirBd_Old.Hin_ZAIKO_YOUHI = CType(GetCellValue_Integer(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.Hin_ZAIKO_YOUHI).Dan), spdListInfo.Fld(GRID_COL.Hin_ZAIKO_YOUHI).Retu), FKDef.genmZaikoYouhi)
-                    SirBd_Old.Hin_SUR_KANRI_KBN = CType(GetCellValue_Integer(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.Hin_SUR_KANRI_KBN).Dan), spdListInfo.Fld(GRID_COL.Hin_SUR_KANRI_KBN).Retu), FKDef.genmSurKanriKbn)
-                    SirBd_Old.LotUriCnt = GetCellValue_Integer(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.LotUriCnt).Dan), spdListInfo.Fld(GRID_COL.LotUriCnt).Retu)
-                    SirBd_Old.LotPrdCnt = GetCellValue_Integer(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.LotPrdCnt).Dan), spdListInfo.Fld(GRID_COL.LotPrdCnt).Retu)
-                    SirBd_Old.LotMacCnt = GetCellValue_Integer(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.LotMacCnt).Dan), spdListInfo.Fld(GRID_COL.LotMacCnt).Retu)
-                    SirBd_Old.LotNskCnt = GetCellValue_Integer(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.LotNskCnt).Dan), spdListInfo.Fld(GRID_COL.LotNskCnt).Retu)
-                    SirBd_Old.LotCutCnt = GetCellValue_Integer(spd1_Main, (Thread_Index + spdListInfo.Fld(GRID_COL.LotCutCnt).Dan), spdListInfo.Fld(GRID_COL.LotCutCnt).Retu)
+                    SirBd_Old.NyuukaCnt_Other = GetCellValue_Integer(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.NyuukaCnt_Other).Dan), spdListInfo.Fld(fldId.NyuukaCnt_Other).Retu)
+                    SirBd_Old.NyuukaInsu_Other = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.NyuukaInsu_Other).Dan), spdListInfo.Fld(fldId.NyuukaInsu_Other).Retu)
+                    SirBd_Old.NyuukaJur_Other = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.NyuukaJur_Other).Dan), spdListInfo.Fld(fldId.NyuukaJur_Other).Retu)
+                    SirBd_Old.NyuukaNagasa_Other = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.NyuukaNagasa_Other).Dan), spdListInfo.Fld(fldId.NyuukaNagasa_Other).Retu)
+                    SirBd_Old.NyuukaKin_Other = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.NyuukaKin_Other).Dan), spdListInfo.Fld(fldId.NyuukaKin_Other).Retu)
+                    SirBd_Old.HMeiNoukiYmd = GetCellValue_Date(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.HMeiNoukiYmd).Dan), spdListInfo.Fld(fldId.HMeiNoukiYmd).Retu)
+                    SirBd_Old.HtuInsu = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.HtuInsu).Dan), spdListInfo.Fld(fldId.HtuInsu).Retu)
+                    SirBd_Old.HtuJur = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.HtuJur).Dan), spdListInfo.Fld(fldId.HtuJur).Retu)
+                    SirBd_Old.HtuNagasa = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.HtuNagasa).Dan), spdListInfo.Fld(fldId.HtuNagasa).Retu)
+                    SirBd_Old.HtuKin = GetCellValue_Decimal(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.HtuKin).Dan), spdListInfo.Fld(fldId.HtuKin).Retu)
+                    SirBd_Old.Hin_JIGYOU_CD = GetCellValue_String(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.Hin_JIGYOU_CD).Dan), spdListInfo.Fld(fldId.Hin_JIGYOU_CD).Retu)
+                    SirBd_Old.Hin_SYOKEIHI_FL = GetCellValue_Integer(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.Hin_SYOKEIHI_FL).Dan), spdListInfo.Fld(fldId.Hin_SYOKEIHI_FL).Retu)
+                    SirBd_Old.Hin_LOT_FL = CType(GetCellValue_Integer(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.Hin_LOT_FL).Dan), spdListInfo.Fld(fldId.Hin_LOT_FL).Retu), FKDef.genmLotFl)
+                    SirBd_Old.Hin_ZAIKO_YOUHI = CType(GetCellValue_Integer(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.Hin_ZAIKO_YOUHI).Dan), spdListInfo.Fld(fldId.Hin_ZAIKO_YOUHI).Retu), FKDef.genmZaikoYouhi)
+                    SirBd_Old.Hin_SUR_KANRI_KBN = CType(GetCellValue_Integer(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.Hin_SUR_KANRI_KBN).Dan), spdListInfo.Fld(fldId.Hin_SUR_KANRI_KBN).Retu), FKDef.genmSurKanriKbn)
+                    SirBd_Old.LotUriCnt = GetCellValue_Integer(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.LotUriCnt).Dan), spdListInfo.Fld(fldId.LotUriCnt).Retu)
+                    SirBd_Old.LotPrdCnt = GetCellValue_Integer(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.LotPrdCnt).Dan), spdListInfo.Fld(fldId.LotPrdCnt).Retu)
+                    SirBd_Old.LotMacCnt = GetCellValue_Integer(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.LotMacCnt).Dan), spdListInfo.Fld(fldId.LotMacCnt).Retu)
+                    SirBd_Old.LotNskCnt = GetCellValue_Integer(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.LotNskCnt).Dan), spdListInfo.Fld(fldId.LotNskCnt).Retu)
+                    SirBd_Old.LotCutCnt = GetCellValue_Integer(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.LotCutCnt).Dan), spdListInfo.Fld(fldId.LotCutCnt).Retu)
 
                     ' The two unit-price fields swap roles by G_TANKA_KBN. For "K",
                     ' SUR_TANKA_ZEIOFF always comes from ZEIOFF / INSU and JUR_TANKA_ZEIOFF comes

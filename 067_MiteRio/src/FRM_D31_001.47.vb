@@ -52,7 +52,7 @@ Partial Public Class FRM_D31_001
                 ' 6.
                 For iCntR = 0 To CInt(intRowCount - .DanSuu + 1) Step CInt(.DanSuu)
 
-                    With .Fld(C40_MeisaiSEQ)
+                    With .Fld(fldId.MEI_SEQ)
                         jj = CInt(SpdComm.GetCellValue_Integer(spd1_Main, (iCntR + .Dan), .Retu))
                     End With
 
@@ -83,13 +83,13 @@ Partial Public Class FRM_D31_001
                     ' Starting from the loaded row keeps every field the grid does not show.
                     wkHeader = m_SirOld.Bd(lngIdx_found)
 
-                    With .Fld(C5_Hin_Nm1)       '品名１
+                    With .Fld(fldId.HIN_NM1)       '品名１
                         wkHeader.HIN_NM1 = CStr(SpdComm.GetCellValue_String(spd1_Main, (iCntR + .Dan), .Retu))
                     End With
-                    With .Fld(C6_Kikaku)       '規格
+                    With .Fld(fldId.KIKAKU)       '規格
                         wkHeader.KIKAKU = CStr(SpdComm.GetCellValue_String(spd1_Main, (iCntR + .Dan), .Retu))
                     End With
-                    With .Fld(C32_IkkatuZei)        '一括税抜額
+                    With .Fld(fldId.KIN)        '一括税抜額
                         ' DENKU_CD "997" stores the bulk amount as the unpaid amount; any other
                         ' code stores it as the collection amount. The field not chosen keeps its
                         ' loaded value.
@@ -102,24 +102,24 @@ Partial Public Class FRM_D31_001
                         End Select
                     End With
 
-                    With .Fld(C50_ZeiRit)       '税率
+                    With .Fld(fldId.ZEIRIT)       '税率
                         wkHeader.ZEIRIT = CInt(SpdComm.GetCellValue_Integer(spd1_Main, (iCntR + .Dan), .Retu))
                     End With
 
-                    With .Fld(C49_KazeiCd)      '課税区分
+                    With .Fld(fldId.KAZEI_CD)      '課税区分
                         wkHeader.KAZEI_CD = CStr(SpdComm.GetCellValue_String(spd1_Main, (iCntR + .Dan), .Retu))
                     End With
 
-                    With .Fld(C33_Bikou)       '備考
+                    With .Fld(fldId.BIKOU)       '備考
                         wkHeader.BIKOU = CStr(SpdComm.GetCellValue_String(spd1_Main, (iCntR + .Dan), .Retu))
                     End With
 
-                    With .Fld(C34_MillNo)       'ﾐﾙｼｰﾄNo
+                    With .Fld(fldId.MILL_NO)       'ﾐﾙｼｰﾄNo
                         wkHeader.MILL_NO = CStr(SpdComm.GetCellValue_String(spd1_Main, (iCntR + .Dan), .Retu))
                     End With
                     '2017/09/06 Ins End
 
-                    With .Fld(C37_Check_MK)         '照合ﾏｰｸ
+                    With .Fld(fldId.CHECK_MK)         '照合ﾏｰｸ
                         If CBool(SpdComm.GetCellValue_Boolean(spd1_Main, (iCntR + .Dan), .Retu)) = True Then
                             wkHeader.CHECK_MK = 1
                         Else
@@ -127,7 +127,7 @@ Partial Public Class FRM_D31_001
                         End If
                     End With
 
-                    With .Fld(C28_ChokusoFl)        '直送区分(値としては全出荷区分)
+                    With .Fld(fldId.CHOKUSO_FL)        '直送区分(値としては全出荷区分)
                         If CBool(SpdComm.GetCellValue_Boolean(spd1_Main, (iCntR + .Dan), .Retu)) = True Then
                             wkHeader.CHOKUSO_FL = 1
                         Else

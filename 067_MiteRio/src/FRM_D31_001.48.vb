@@ -211,7 +211,7 @@ Partial Public Class FRM_D31_001
                     Dim bKingkEditable As Boolean = SpdComm.GetCellState_Editable(spd1_Main, RefRow + m_SpdInfo.Fld(32).Dan, m_SpdInfo.Fld(32).Retu)
 
                     '現掛区分が現金、または現掛以外なら、伝票の現掛区分と一致してるかチェック
-                    If m_DenkuSir(kr_idx).GENKAKE_FL = genmGenKakeFl.GenkinKake OrElse
+                    If m_DenkuSir(kr_idx).GENKAKE_FL = genmGenKakeFl.None OrElse
                        m_DenkuSir(kr_idx).GENKAKE_FL = m_Target.GENKAKE_FL _
                     Then
                         '現掛区分が現金、または一致してるならOK
@@ -291,9 +291,9 @@ Partial Public Class FRM_D31_001
                             Select Case Trim(m_SirNew.Bd(i).DENKU_CD)
                                 '仕入・返品の場合
                                 Case "110", "120", "111", "121", "112", "122"
-                                    If m_Target.KAKOU_FL = genmKakouFl.Hikakou Then
+                                    If m_Target.KAKOU_FL = genmKakouFl.Sir Then
                                         '非加工 の場合
-                                        If m_SirNew.Bd(i).CHOKUSO_FL = genmChokuFl.Off Then
+                                        If m_SirNew.Bd(i).CHOKUSO_FL = 0 Then
                                             '直送区分＝OFFの場合、倉庫の入力を求める
                                             PO_ErrRow = RefRow + m_SpdInfo.Fld(22).Dan
                                             PO_ErrCol = m_SpdInfo.Fld(22).Retu
@@ -303,7 +303,7 @@ Partial Public Class FRM_D31_001
                                     Else
                                         '加工・加工OEM の場合
                                         '商品ロット区分＝通常 であり、かつ直送区分＝OFFであれば
-                                        If m_SirNew.Bd(i).Hin_LOT_FL = genmLotFl.Normal AndAlso m_SirNew.Bd(i).CHOKUSO_FL = genmChokuFl.Off Then
+                                        If m_SirNew.Bd(i).Hin_LOT_FL = genmLotFl.Normal AndAlso m_SirNew.Bd(i).CHOKUSO_FL = 0 Then
                                             '直送区分＝OFFの場合、倉庫の入力を求める
                                             PO_ErrRow = RefRow + m_SpdInfo.Fld(22).Dan
                                             PO_ErrCol = m_SpdInfo.Fld(22).Retu
@@ -461,7 +461,7 @@ Partial Public Class FRM_D31_001
                     ' 111 and 121 are checked.
                     If gunyUSE_SOUKO = genmKyokaKbn.Ari AndAlso
                        Trim(m_SirNew.Bd(i).SOUKO_CD) <> "" AndAlso
-                       gunyCHECK_ZAIKO <> genmCheck3Type.Off _
+                       gunyCHECK_ZAIKO <> genmCheck3Type.Nasi _
                        Then
                         '返品伝票の場合はチェックさせない。
                         Select Case Trim(m_SirNew.Bd(i).DENKU_CD)

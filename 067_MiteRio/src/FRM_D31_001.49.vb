@@ -16,8 +16,8 @@ Partial Public Class FRM_D31_001
 
         Const FUNCTION_NAME As String = "Function ZaikoCheck2"
 
-        ' Preset so that the exception path, which has no Return, yields C_ERROR.
-        ZaikoCheck2 = C_ERROR
+        ' Preset so that the exception path, which has no Return, yields C_ERR.
+        ZaikoCheck2 = C_ERR
 
         Try
             PO_ErrMsg = ""
@@ -28,7 +28,7 @@ Partial Public Class FRM_D31_001
 
             ' Entries are read from index 1 and each new one is appended at Length, so index 0 is
             ' never used. m_ZaikoChecked must already be an array here; otherwise Length throws
-            ' and the call returns C_ERROR.
+            ' and the call returns C_ERR.
             For ii As Integer = 1 To m_ZaikoChecked.Length - 1
                 If m_ZaikoChecked(ii).SOUKO_CD = PI_SoukoCd AndAlso m_ZaikoChecked(ii).HIN_CD = PI_HinCd Then
                     Return C_OK
@@ -49,10 +49,10 @@ Partial Public Class FRM_D31_001
             '商品在庫情報取得(MASTER及び商品在庫M)
             '   在庫→ZAIKO構造体にｾｯﾄ
             Select Case CalcGenZaiko(PI_SoukoCd, PI_HinCd, PI_Sunpou1, PI_Sunpou2, PI_Sunpou3, PI_Sunpou4, m_KjnDate.ZaikoKjnYmd, ZAIKO, PO_ErrMsg)
-                Case C_ERROR
-                    Return C_ERROR
+                Case C_ERR
+                    Return C_ERR
                 Case C_OK
-                ' Any result other than C_OK or C_ERROR ends the check as passed.
+                ' Any result other than C_OK or C_ERR ends the check as passed.
                 Case Else
                     Return C_OK
             End Select
@@ -71,7 +71,7 @@ Partial Public Class FRM_D31_001
                     ' The check runs only when PI_Sunpou4 equals the standard dimension and a
                     ' maximum is set; a maximum of zero means no limit. The flag chooses effective
                     ' or actual weight for the comparison, but the message always shows both.
-                    ' Exceeding the maximum returns 200, not C_ERROR.
+                    ' Exceeding the maximum returns 200, not C_ERR.
                     If gkinoSIR_PRIORITY_YUKOZAIKO Then '有効在庫判定優先区分 優先有り
 
                         '基準寸法と在庫取得値が等しい
@@ -128,12 +128,12 @@ Partial Public Class FRM_D31_001
     ''' <summary>
     ''' Finishes the slip lines before saving. It carries per-rate rounding tax onto tax lines,
     ''' numbers new lines, rebuilds or deletes the consumption-tax lines, then opens the lot review
-    ''' when lot prices changed. Returns C_ERROR on an exception or when the review does not return
+    ''' when lot prices changed. Returns C_ERR on an exception or when the review does not return
     ''' C_OK.
     ''' </summary>
     Private Function UpdateBdList(ByRef PO_ErrMsg As String) As Integer
 
-        UpdateBdList = C_ERROR
+        UpdateBdList = C_ERR
         Dim intCnt As Integer
         Dim arrSirBd As CLS_D31_Sir.gtypSirBd = Nothing
         Dim intProcDenKbn As Integer
@@ -200,7 +200,7 @@ Partial Public Class FRM_D31_001
                                                         arrSirBd.ZEI += g_TotalByZeirit(ii).Syokeihi_HasuuZei
                                                         '一括税伝票の場合
                                                         arrSirBd.IKKATUZEI = arrSirBd.ZEI
-                                                        arrSirBd.KAIK_IKKATUZEI = C_ZERO
+                                                        arrSirBd.KAIK_IKKATUZEI = 0
                                                         arrSirBd.MIHA_IKKATUZEI = arrSirBd.IKKATUZEI
                                                         blnSyokeihiHasuuZeiCalcSts = True
                                                     Else
@@ -210,7 +210,7 @@ Partial Public Class FRM_D31_001
                                                         ' their bulk fields refreshed: the whole bulk amount
                                                         ' goes on MIHA_IKKATUZEI and none on KAIK_IKKATUZEI.
                                                         ' Other lines use the reverse split.
-                                                        arrSirBd.KAIK_IKKATUZEI = C_ZERO
+                                                        arrSirBd.KAIK_IKKATUZEI = 0
                                                         arrSirBd.MIHA_IKKATUZEI = arrSirBd.ZEI
                                                     End If
                                                 Else
@@ -221,12 +221,12 @@ Partial Public Class FRM_D31_001
                                                         arrSirBd.ZEIOFF -= g_TotalByZeirit(ii).Kake_HasuuZei
                                                         arrSirBd.ZEI += g_TotalByZeirit(ii).Kake_HasuuZei
                                                         arrSirBd.IKKATUZEI = arrSirBd.ZEI
-                                                        arrSirBd.MIHA_IKKATUZEI = C_ZERO
+                                                        arrSirBd.MIHA_IKKATUZEI = 0
                                                         arrSirBd.KAIK_IKKATUZEI = arrSirBd.IKKATUZEI
                                                         blnKakeHasuuZeiCalcSts = True
                                                     Else
                                                         arrSirBd.IKKATUZEI = arrSirBd.ZEI
-                                                        arrSirBd.MIHA_IKKATUZEI = C_ZERO
+                                                        arrSirBd.MIHA_IKKATUZEI = 0
                                                         arrSirBd.KAIK_IKKATUZEI = arrSirBd.ZEI
                                                     End If
                                                 End If
@@ -520,7 +520,7 @@ Partial Public Class FRM_D31_001
     ''' </summary>
     Private Function UpdateSirNewStruct_IkkatuZei(ByRef PO_ErrMsg As String) As Integer
 
-        UpdateSirNewStruct_IkkatuZei = C_ERROR
+        UpdateSirNewStruct_IkkatuZei = C_ERR
         Dim uni As CLS_D31_Sir.gtypSirBd
         uni = Nothing
         Dim str As CLS_D31_Sir.gtypSirBd = Nothing
@@ -570,12 +570,12 @@ Partial Public Class FRM_D31_001
                             Exit For
                         End If
                     Next
-                    ' One unmatched line stops the method with C_ERROR. Lines before it have
+                    ' One unmatched line stops the method with C_ERR. Lines before it have
                     ' already been rewritten.
                     If Not Bflg Then
                         '対象データが無い場合
                         PO_ErrMsg = "読込時のボディデータの取得に失敗しました。(一括税)"
-                        Return C_ERROR
+                        Return C_ERR
                     Else
                         '掛・未払消費税額を加算する。
                         Select Case uni.DENKU_CD
@@ -590,7 +590,7 @@ Partial Public Class FRM_D31_001
                                 uni.IKKATUZEI = str.IKKATUZEI + (uni.MIHA_IKKATUZEI - str.MIHA_IKKATUZEI)
 
                                 '一括税計上時に掛消費税額を0にする。
-                                uni.KAIK_IKKATUZEI = C_ZERO
+                                uni.KAIK_IKKATUZEI = 0
 
                             Case Else
 
@@ -598,11 +598,11 @@ Partial Public Class FRM_D31_001
                                 uni.ZEI = str.ZEI + (uni.KAIK_IKKATUZEI - str.KAIK_IKKATUZEI)
                                 uni.IKKATUZEI = str.IKKATUZEI + (uni.KAIK_IKKATUZEI - str.KAIK_IKKATUZEI)
                                 '一括税計上時に未払消費税額を0にする。
-                                uni.MIHA_IKKATUZEI = C_ZERO
+                                uni.MIHA_IKKATUZEI = 0
                         End Select
 
                         uni.INPMAN = gstrInpMan
-                        uni.CNTER = C_MINUS_ONE
+                        uni.CNTER = -1
 
                         ' Every line is marked Upd, replacing any Add, Del or Skip set earlier.
                         uni.KousinSiji = CLS_D31_Sir.enmKouSiji.Upd

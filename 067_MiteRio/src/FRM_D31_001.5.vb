@@ -35,7 +35,7 @@ Partial Public Class FRM_D31_001
 
                         m_SirNew.CNTER_Sir = m_Sirsk.CNTER
 
-                        If m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.YuTo Then
+                        If m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.SeiqSoto Then
                             With radGenkakeFl_Cash
                                 .Enabled = False
                                 .Visible = False
@@ -399,9 +399,9 @@ Partial Public Class FRM_D31_001
                             SotoZeiGokei = CDec(txtZeiSum.Value)
 
                             ' 消費税レート別の配列の計算を行う
-                            For cntTax As Integer = 0 To MDL_Main.g_TotalByZeirit.Count - 1
-                                KakeKingaku += MDL_Main.g_TotalByZeirit(cntTax).Kake_IKKATUZEI
-                                SyokeihiKingaku += MDL_Main.g_TotalByZeirit(cntTax).Syokeihi_IKKATUZEI
+                            For cntTax As Integer = 0 To MDL_D31_Main.g_TotalByZeirit.Count - 1
+                                KakeKingaku += MDL_D31_Main.g_TotalByZeirit(cntTax).Kake_IKKATUZEI
+                                SyokeihiKingaku += MDL_D31_Main.g_TotalByZeirit(cntTax).Syokeihi_IKKATUZEI
                             Next
 
                             ' 外税額の加算
@@ -849,23 +849,23 @@ Partial Public Class FRM_D31_001
             ' On a switch to credit, each rate's credit fields take the full amounts; a switch to
             ' cash leaves them unchanged.
             If eNewGenkakeFl = FKDef.genmGenKakeFl.Kake Then
-                Dim dtlTotal As MDL_Main.typTotalByZeirit
+                Dim dtlTotal As MDL_D31_Main.typTotalByZeirit
                 '現掛区分が「掛」の時、現在金額を掛金に代入
-                For ii As Integer = 0 To MDL_Main.g_TotalByZeirit.Count - 1
-                    dtlTotal = New MDL_Main.typTotalByZeirit
-                    dtlTotal = MDL_Main.g_TotalByZeirit(ii)
+                For ii As Integer = 0 To MDL_D31_Main.g_TotalByZeirit.Count - 1
+                    dtlTotal = New MDL_D31_Main.typTotalByZeirit
+                    dtlTotal = MDL_D31_Main.g_TotalByZeirit(ii)
 
                     ' 掛金額設定
-                    dtlTotal.Kake_KIN = MDL_Main.g_TotalByZeirit(ii).KIN
-                    dtlTotal.Kake_ZEIOFF = MDL_Main.g_TotalByZeirit(ii).ZEIOFF
-                    dtlTotal.Kake_ZEI = MDL_Main.g_TotalByZeirit(ii).ZEI
+                    dtlTotal.Kake_KIN = MDL_D31_Main.g_TotalByZeirit(ii).KIN
+                    dtlTotal.Kake_ZEIOFF = MDL_D31_Main.g_TotalByZeirit(ii).ZEIOFF
+                    dtlTotal.Kake_ZEI = MDL_D31_Main.g_TotalByZeirit(ii).ZEI
                     ' 一括消費税を設定する
-                    dtlTotal.Kake_IKKATUZEI = MDL_Main.g_TotalByZeirit(ii).IKKATUZEI
-                    dtlTotal.Kake_HasuuZei = MDL_Main.g_TotalByZeirit(ii).HasuuZei
+                    dtlTotal.Kake_IKKATUZEI = MDL_D31_Main.g_TotalByZeirit(ii).IKKATUZEI
+                    dtlTotal.Kake_HasuuZei = MDL_D31_Main.g_TotalByZeirit(ii).HasuuZei
 
                     ' Writing the element back keeps the change whether the list hands out a copy
                     ' or a reference.
-                    MDL_Main.g_TotalByZeirit(ii) = dtlTotal
+                    MDL_D31_Main.g_TotalByZeirit(ii) = dtlTotal
                 Next
             End If
 

@@ -46,9 +46,9 @@ Partial Public Class FRM_D31_001
                     ' drConflict and drOtLock both become Warikomi. Warikomi gets no web upload
                     ' and no label printing, but SubAfterKousinBtn still resets the mode as it
                     ' does for Ok.
-                    If RET = XlsDF.CLS_XlsDF.drConflict OrElse RET = XlsDF.CLS_XlsDF.drOtLock Then
+                    If RET = -100 OrElse RET = Com01Def.Com01Err.NoMyRec Then
                         .Result = bgKousinResult.Warikomi
-                    ElseIf RET <> MA01Def.mcFuncOK Then
+                    ElseIf RET <> Com01Def.Com01Err.Ok Then
                         .Result = bgKousinResult.Err
                     Else
                         .Result = bgKousinResult.Ok
@@ -58,7 +58,7 @@ Partial Public Class FRM_D31_001
 
                     RET = m_clsSir.InsertOneDenpyo(m_SirNew, .MntYmd, True, .ErrMsg, .SaiWrnMsg, True)
 
-                    If RET = XlsDF.CLS_XlsDF.drConflict OrElse RET = XlsDF.CLS_XlsDF.drOtLock Then
+                    If RET = -100 OrElse RET = Com01Def.Com01Err.NoMyRec Then
                         .Result = bgKousinResult.Warikomi
                         'コピー新規モードを抜ける
                         m_bAutoUnload = True
@@ -67,7 +67,7 @@ Partial Public Class FRM_D31_001
                         .ErrMsg &= vbCrLf & vbCrLf & "この仕入先に対する仕入入力を行うには、" & vbCrLf _
                                  & "売上入力画面の終了後に、メニューから仕入入力を開き、" & vbCrLf _
                                  & "仕入入力の新規登録で、仕入先コードを入力して下さい。"
-                    ElseIf RET <> MA01Def.mcFuncOK Then
+                    ElseIf RET <> Com01Def.Com01Err.Ok Then
                         .Result = bgKousinResult.Err
                     Else
                         .Result = bgKousinResult.Ok
@@ -79,14 +79,14 @@ Partial Public Class FRM_D31_001
 
                     RET = m_clsSir.InsertOneDenpyo(m_SirNew, .MntYmd, True, .ErrMsg, .SaiWrnMsg, True)
 
-                    If RET = XlsDF.CLS_XlsDF.drConflict OrElse RET = XlsDF.CLS_XlsDF.drOtLock Then
+                    If RET = -100 OrElse RET = Com01Def.Com01Err.NoMyRec Then
                         .Result = bgKousinResult.Warikomi
                         'コピー新規モードを抜ける
                         m_bAutoUnload = True
                         .ErrMsg &= vbCrLf & vbCrLf & "この発注Noに対する仕入入力を行うには、" & vbCrLf _
                                     & "売上入力画面の終了後に、メニューから仕入入力を開き、" & vbCrLf _
                                     & "仕入入力の新規登録で、発注Noを入力して下さい。"
-                    ElseIf RET <> MA01Def.mcFuncOK Then
+                    ElseIf RET <> Com01Def.Com01Err.Ok Then
                         .Result = bgKousinResult.Err
                     Else
                         .Result = bgKousinResult.Ok
@@ -98,14 +98,14 @@ Partial Public Class FRM_D31_001
 
                     RET = m_clsSir.UpdateOneDenpyo(m_SirNew, .MntYmd, True, .ErrMsg, True)
 
-                    If RET = XlsDF.CLS_XlsDF.drConflict OrElse RET = XlsDF.CLS_XlsDF.drOtLock Then
+                    If RET = -100 OrElse RET = Com01Def.Com01Err.NoMyRec Then
                         .Result = bgKousinResult.Warikomi
                         If m_Mode = MyMode.QuickEditWithAutoUnload Then
                             '簡単修正モードだった場合、コレで終了（画面が閉じる）
                             m_bAutoUnload = True
                         End If
 
-                    ElseIf RET <> MA01Def.mcFuncOK Then
+                    ElseIf RET <> Com01Def.Com01Err.Ok Then
                         .Result = bgKousinResult.Err
                     Else
                         .Result = bgKousinResult.Ok
@@ -118,14 +118,14 @@ Partial Public Class FRM_D31_001
                 Case bgKousinType.DataUpdate_IkkatuZei
                     RET = m_clsSir.UpdateOneDenpyo_IkkatuZei(m_SirNew, .MntYmd, True, .ErrMsg, True)
 
-                    If RET = XlsDF.CLS_XlsDF.drConflict OrElse RET = XlsDF.CLS_XlsDF.drOtLock Then
+                    If RET = -100 OrElse RET = Com01Def.Com01Err.NoMyRec Then
                         .Result = bgKousinResult.Warikomi
                         If m_Mode = MyMode.QuickEditWithAutoUnload Then
                             '簡単修正モードだった場合、コレで終了（画面が閉じる）
                             m_bAutoUnload = True
                         End If
 
-                    ElseIf RET <> MA01Def.mcFuncOK Then
+                    ElseIf RET <> Com01Def.Com01Err.Ok Then
                         .Result = bgKousinResult.Err
                     Else
                         .Result = bgKousinResult.Ok
@@ -139,7 +139,7 @@ Partial Public Class FRM_D31_001
 
                     RET = m_clsSir.DeleteOneDenpyo(m_SirOld, .MntYmd, True, .ErrMsg, True)
 
-                    If RET = XlsDF.CLS_XlsDF.drConflict OrElse RET = XlsDF.CLS_XlsDF.drOtLock Then
+                    If RET = -100 OrElse RET = Com01Def.Com01Err.NoMyRec Then
                         .Result = bgKousinResult.Warikomi
                         If m_Mode = MyMode.QuickDeleteWithAutoUnload Then
                             '簡単削除モードだった場合、コレで終了（画面が閉じる）
@@ -159,7 +159,7 @@ Partial Public Class FRM_D31_001
                 Case bgKousinType.DataDelete_IkkatuZei
                     RET = m_clsSir.DeleteOneDenpyo_IkkatuZei(m_SirOld, .MntYmd, True, .ErrMsg, True)
 
-                    If RET = XlsDF.CLS_XlsDF.drConflict OrElse RET = XlsDF.CLS_XlsDF.drOtLock Then
+                    If RET = -100 OrElse RET = Com01Def.Com01Err.NoMyRec Then
                         .Result = bgKousinResult.Warikomi
                         If m_Mode = MyMode.QuickDeleteWithAutoUnload Then
                             '簡単削除モードだった場合、コレで終了（画面が閉じる）
@@ -591,7 +591,7 @@ Partial Public Class FRM_D31_001
                                                         C_GAMEN_NAME, MessageBoxButtons.YesNo, MessageBoxIcon.Information)
                             If Result = Windows.Forms.DialogResult.Yes Then
                                 'コピー元取得して削除モードに入る
-                                SubModeQuickEdit_2(MDL_Main.g_CopySetting.Old_DATA_NO, MyMode.Delete_2)
+                                SubModeQuickEdit_2(MDL_D31_Main.g_CopySetting.Old_DATA_NO, MyMode.Delete_2)
                                 Exit Sub
                             End If
                         End If

@@ -256,7 +256,7 @@ Partial Public Class FRM_D31_001
                             strDEN_BNR_CD = "111" OrElse _
                             strDEN_BNR_CD = "121" Then
 
-                            If FK01.gunyYUKOUZAIKO_KBN = FKDef.genmYUKOUZAIKO_KBN.OFF Then   '在庫区分未使用時は在庫数0
+                            If FK01.gunyYUKOUZAIKO_KBN = FKDef.genmYukoZaikoKbn.No Then   '在庫区分未使用時は在庫数0
                                 typZaikoCalc.YUKO_INSU = 0
                                 typZaikoCalc.YUKO_JUR = 0
                             End If

@@ -556,7 +556,7 @@ Partial Public Class FRM_D31_001
             ' unless the mouse flag is set.
             If Me.grpHd.Visible Then
                 Select Case m_Mode
-                    Case MyMode.Init, MyMode.Add_1, MyMode.Edit_1, MyMode.Delete_1
+                    Case MyMode.InitErr, MyMode.Add_1, MyMode.Edit_1, MyMode.Delete_1
                         'ヘッダー部を隠している最中なら表示しない
                     Case Else
                         ShrinkHeaderPanel(strMyName)    'ヘッダーパネルを縮小表示状態にする

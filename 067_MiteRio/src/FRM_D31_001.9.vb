@@ -24,19 +24,15 @@ Partial Public Class FRM_D31_001
 
 			With m_SpdInfo
 
-				' Each record takes three grid rows. Dan is the row inside the record (0 to 2),
-				' and Retu is the grid column. The hidden-field packing below wraps after Dan 2 to
-				' match this.
+				' Each record takes three grid rows (Dan 0 to 2); Retu is the grid column, as the
+				' designer lays out the sheet (削除, 発注No/行No, 伝区, 商品コード/規格, 品名/寸法/公差 ...).
 				.DanSuu = 3
 				.ColCnt_Dsp = 0
 				.ColCnt_All = 0
 
-				.FldCnt_Dsp = fldId.fld0Max_Dsp
-				.FldCnt_All = fldId.flgMax_All
+				.FldCnt_Dsp = fldId.Count_Dsp
+				.FldCnt_All = fldId.Count_All
 
-				' Fld is indexed directly by fldId values. The fldId members must therefore run
-				' without gaps from 0 to flgMax_All - 1, with every displayed field below
-				' fld0Max_Dsp.
 				ReDim .Fld(.FldCnt_All - 1) '' <=ここで設定しなくてもPG内で設定
 
 				.BlankCellStyleNm = C_STYLENAME_TEXT
@@ -45,478 +41,228 @@ Partial Public Class FRM_D31_001
 				''---------------------------------------------------
 				''画面上部
 				''---------------------------------------------------
-				For ii As Integer = 0 To fldId.fld0Max_Dsp - 1
+				For ii As Integer = 0 To fldId.Count_Dsp - 1
 
 					With .Fld(ii)
 
 						.Initialize()
-						' The field name comes from the enum member name. An index with no
-						' matching member would produce its number as the name instead.
 						.Nm = CType(ii, fldId).ToString
 						.IsDisp = True
 						.IsSkip = False
 						.CanEditAsNewRow = False
 
-						' Retu plus ColSpan sets the rightmost column a field reaches. The loop
-						' after this Select uses that value to size the grid, so a wrong Retu or
-						' ColSpan here changes ColCnt_Dsp.
 						Select Case ii
-							Case fldId.Jyotai                 '選択
-								.Retu = 0
-								.Dan = 0
-								' RowSpan 3 covers all three Dan rows of the record, so the
-								' selection check box is the only cell in column 0.
-								.RowSpan = 3
+							Case fldId.DelChk                 '削除
+								.Retu = 0 : .Dan = 0 : .RowSpan = 2
+								.CellStyleNm = C_STYLENAME_CHK
+								.ValueAsNewRow = False
+							Case fldId.HTU_NO                 '発注No
+								.Retu = 1 : .Dan = 0
+								.CellStyleNm = C_STYLENAME_TEXT_RIGHT
+								.ValueAsNewRow = ""
+								.CanEditAsNewRow = True
+							Case fldId.HLINE_NO               '発注行No
+								.Retu = 1 : .Dan = 1
+								.CellStyleNm = C_STYLENAME_INTEGER_HIDE_ZERO
+								.ValueAsNewRow = 0
+							Case fldId.DENKU_RM               '伝区
+								.Retu = 2 : .Dan = 0
+								.CellStyleNm = C_STYLENAME_TEXT
+								.ValueAsNewRow = ""
+							Case fldId.HIN_CD                 '商品コード
+								.Retu = 3 : .Dan = 0
+								.CellStyleNm = C_STYLENAME_TEXT
+								.ValueAsNewRow = ""
+								.CanEditAsNewRow = True
+							Case fldId.HIN_NM1                '品名
+								.Retu = 4 : .Dan = 0 : .ColSpan = 6
+								.CellStyleNm = C_STYLENAME_TEXT
+								.ValueAsNewRow = ""
+							Case fldId.KIKAKU                 '規格・型番
+								.Retu = 3 : .Dan = 1
+								.CellStyleNm = C_STYLENAME_TEXT
+								.ValueAsNewRow = ""
+							Case fldId.SUNPOU_1, fldId.SUNPOU_2, fldId.SUNPOU_3, fldId.SUNPOU_4   '寸法１～４
+								.Retu = 4 + ((ii - fldId.SUNPOU_1) \ 3) * 2 : .Dan = 1 : .ColSpan = 2
+								.CellStyleNm = C_STYLENAME_SUNPOU
+								.ValueAsNewRow = 0D
+							Case fldId.KOUSA_1_P, fldId.KOUSA_2_P, fldId.KOUSA_3_P, fldId.KOUSA_4_P   '公差(＋)
+								.Retu = 4 + ((ii - fldId.KOUSA_1_P) \ 3) * 2 : .Dan = 2
+								.CellStyleNm = C_STYLENAME_KOUSA
+								.ValueAsNewRow = 0D
+							Case fldId.KOUSA_1_N, fldId.KOUSA_2_N, fldId.KOUSA_3_N, fldId.KOUSA_4_N   '公差(－)
+								.Retu = 5 + ((ii - fldId.KOUSA_1_N) \ 3) * 2 : .Dan = 2
+								.CellStyleNm = C_STYLENAME_KOUSA
+								.ValueAsNewRow = 0D
+							Case fldId.TANI_JUR               '単位重量
+								.Retu = 10 : .Dan = 0 : .ColSpan = 2
+								.CellStyleNm = C_STYLENAME_TANIJUR
+								.ValueAsNewRow = 0D
+							Case fldId.INSU                   '員数
+								.Retu = 12 : .Dan = 0
+								.CellStyleNm = C_STYLENAME_SUR
+								.ValueAsNewRow = 0D
+							Case fldId.JUR                    '重量
+								.Retu = 12 : .Dan = 1
+								.CellStyleNm = C_STYLENAME_JUR
+								.ValueAsNewRow = 0D
+							Case fldId.SOUKO_CD               '倉庫ｺｰﾄﾞ
+								.Retu = 13 : .Dan = 0
+								.CellStyleNm = C_STYLENAME_TEXT
+								.ValueAsNewRow = ""
+							Case fldId.SOUKO_RM               '倉庫略名
+								.Retu = 13 : .Dan = 1
+								.CellStyleNm = C_STYLENAME_TEXT
+								.ValueAsNewRow = ""
 								.IsSkip = True
-                                .CellStyleNm = C_STYLENAME_CHK
-                                .ValueAsNewRow = False
-							Case fldId.HtuNoMei               '発注№
-								.Retu = 1
-								.Dan = 0
-                                .CellStyleNm = C_STYLENAME_TEXT_RIGHT
-                                .ValueAsNewRow = ""
-							Case fldId.HtuRen                 '発注連番
-								.Retu = 1
-								.Dan = 1
-                                .CellStyleNm = C_STYLENAME_INTEGER_HIDE_ZERO
-                                .ValueAsNewRow = 0
-                            Case fldId.HinmeiNm               '品名
-                                .Retu = 2
-                                .Dan = 0
-                                .CellStyleNm = C_STYLENAME_TEXT
-                                .ValueAsNewRow = ""
-                                .CanEditAsNewRow = True
-                            Case fldId.KanyukiNm              '荷受機名
-                                .Retu = 3
-                                .Dan = 0
-                                .CellStyleNm = C_STYLENAME_TEXT
-                                .ValueAsNewRow = ""
-                                .CanEditAsNewRow = True
-                            Case fldId.KikakuNm               '規格
-                                .Retu = 3
-                                .Dan = 1
-                                .CellStyleNm = C_STYLENAME_TEXT
-                                .ValueAsNewRow = ""
-                            Case fldId.Sunpou                 '寸法(長さ,巾,高さ)
-                                .Retu = 4
-                                .Dan = 0
-                                ' Without the third dimension the heading covers columns 4 to 7
-                                ' (Nagasa, Hutosa, Futosa, Takasa). With it the heading covers
-                                ' columns 4 to 9, adding TakasaNm, TakasaKousa and HtuHukusuu1 at
-                                ' columns 8 and 9. DispSetting_By_Unyou hides those three fields
-                                ' under the same setting, so the two places must change together.
-                                If (gunyUSE_SUNPOU_3 = FKDef.genmKyokaKbn.Nasi) Then
-                                    .ColSpan = 4
-                                Else
-                                    .ColSpan = 6
-                                End If
-                                .CellStyleNm = C_STYLENAME_TEXT
-                                .ValueAsNewRow = ""
-                            Case fldId.NagasaNm
-                                .Retu = 4
-                                .Dan = 1
-                                ' ColSpan 2 puts this name cell above Nagasa (column 4) and Hutosa
-                                ' (column 5) on row 2. FutosaNm, TakasaNm, TaniNm and Tan_Sur pair
-                                ' up their columns the same way.
-                                .ColSpan = 2
-                                .CellStyleNm = C_STYLENAME_SUNPOU
-                                .ValueAsNewRow = 0
-                            Case fldId.Nagasa
-                                .Retu = 4
-                                .Dan = 2
-                                .CellStyleNm = C_STYLENAME_KOUSA
-                                .ValueAsNewRow = 0
-                            Case fldId.Hutosa
-                                .Retu = 5
-                                .Dan = 2
-                                .CellStyleNm = C_STYLENAME_KOUSA
-                                .ValueAsNewRow = 0
-                            Case fldId.FutosaNm
-                                .Retu = 6
-                                .Dan = 1
-                                .ColSpan = 2
-                                .CellStyleNm = C_STYLENAME_SUNPOU
-                                .ValueAsNewRow = 0
-                            Case fldId.Futosa
-                                .Retu = 6
-                                .Dan = 2
-                                .CellStyleNm = C_STYLENAME_KOUSA
-                                .ValueAsNewRow = 0
-                            Case fldId.Takasa
-                                .Retu = 7
-                                .Dan = 2
-                                .CellStyleNm = C_STYLENAME_KOUSA
-                                .ValueAsNewRow = 0
-                            Case fldId.TakasaNm
-                                .Retu = 8
-                                .Dan = 1
-                                .ColSpan = 2
-                                .CellStyleNm = C_STYLENAME_SUNPOU
-                                .ValueAsNewRow = 0
-                            Case fldId.TakasaKousa
-                                .Retu = 8
-                                .Dan = 2
-                                .CellStyleNm = C_STYLENAME_KOUSA
-                                .ValueAsNewRow = 0
-                            Case fldId.HtuHukusuu1
-                                .Retu = 9
-                                .Dan = 2
-                                .CellStyleNm = C_STYLENAME_KOUSA
-                                .ValueAsNewRow = 0
-                            Case fldId.Tan_Sur
-                                .Retu = 10
-                                .Dan = 0
-                                .ColSpan = 2
-                                .CellStyleNm = C_STYLENAME_TANIJUR
-                                ' Quantity, weight, price and amount columns start new rows with
-                                ' Decimal.Zero, whereas code and counter columns start with the
-                                ' Integer 0.
-                                .ValueAsNewRow = Decimal.Zero
-                            Case fldId.TaniNm
-                                .Retu = 10
-                                .Dan = 1
-                                .ColSpan = 2
-                                .CellStyleNm = C_STYLENAME_SUNPOU
-                                .ValueAsNewRow = 0
-                            Case fldId.Tani
-                                .Retu = 10
-                                .Dan = 2
-                                .CellStyleNm = C_STYLENAME_KOUSA
-                                .ValueAsNewRow = 0
-                            Case fldId.HtuHukusuu2
-                                .Retu = 11
-                                .Dan = 2
-                                .CellStyleNm = C_STYLENAME_KOUSA
-                                .ValueAsNewRow = 0
-                            Case fldId.Sur
-                                .Retu = 12
-                                .Dan = 0
-                                .CellStyleNm = C_STYLENAME_SUR
-                                .ValueAsNewRow = Decimal.Zero
-                            Case fldId.Jur
-                                .Retu = 12
-                                .Dan = 1
-                                .CellStyleNm = C_STYLENAME_JUR
-                                .ValueAsNewRow = Decimal.Zero
-                            Case fldId.SokoChozoNm
-                                .Retu = 13
-                                .Dan = 0
-                                .CellStyleNm = C_STYLENAME_TEXT
-                                .ValueAsNewRow = ""
-                            Case fldId.RiyouSize
-                                .Retu = 13
-                                .Dan = 1
-                                .CellStyleNm = C_STYLENAME_TEXT
-                                .ValueAsNewRow = ""
-                            Case fldId.RiyouNm
-                                .Retu = 14
-                                .Dan = 0
-                                .CellStyleNm = C_STYLENAME_TEXT
-                                .ValueAsNewRow = ""
-                            Case fldId.Riyou
-                                .Retu = 14
-                                .Dan = 1
-                                .CellStyleNm = C_STYLENAME_TEXT_RIGHT
-                                .ValueAsNewRow = ""
-                            Case fldId.Senyou
-                                .Retu = 15
-                                .Dan = 1
-                                .CellStyleNm = C_STYLENAME_TEXT_MID
-                                .ValueAsNewRow = ""
-                            Case fldId.RotNo
-                                .Retu = 16
-                                .Dan = 0
-                                .CellStyleNm = C_STYLENAME_TEXT
-                                .ValueAsNewRow = ""
-                            Case fldId.HizukeNohinFl
-                                .Retu = 16
-                                .Dan = 1
-                                .CellStyleNm = C_STYLENAME_CHK
-                                .ValueAsNewRow = False
-                                .CanEditAsNewRow = False    '勝手に変更不可
-                            Case fldId.SirNagasa
-                                .Retu = 17
-                                .Dan = 0
-                                .CellStyleNm = C_STYLENAME_NAGASA
-                                .ValueAsNewRow = Decimal.Zero
-                            Case fldId.SirSur
-                                .Retu = 17
-                                .Dan = 1
-                                .CellStyleNm = C_STYLENAME_SIR_SUR
-                                .ValueAsNewRow = Decimal.Zero
-                            Case fldId.SirTanka
-                                .Retu = 18
-                                .Dan = 1
-                                .CellStyleNm = C_STYLENAME_TANKA
-                                .ValueAsNewRow = Decimal.Zero
-                            Case fldId.SirKin
-                                .Retu = 19
-                                .Dan = 1
-                                .CellStyleNm = C_STYLENAME_KIN
-                                .ValueAsNewRow = Decimal.Zero
-                            Case fldId.HaisouKbnNm
-                                .Retu = 20
-                                .Dan = 0
-                                .CellStyleNm = C_STYLENAME_TEXT
-                                .ValueAsNewRow = ""
-                                .CanEditAsNewRow = True
-                            Case fldId.HaisouKbn
-                                .Retu = 20
-                                .Dan = 1
-                                .CellStyleNm = C_STYLENAME_TEXT
-                                .ValueAsNewRow = ""
-                            Case fldId.JyutyuNo
-                                .Retu = 21
-                                .Dan = 0
-                                .CellStyleNm = C_STYLENAME_TEXT_RIGHT
-                                .ValueAsNewRow = ""
-                            Case fldId.JyutyuGyo
-                                .Retu = 21
-                                .Dan = 1
-                                .CellStyleNm = C_STYLENAME_INTEGER_HIDE_ZERO
-                                .ValueAsNewRow = 0
-                            Case fldId.GokeiFl
-                                .Retu = 22
-                                .Dan = 0
-                                .CellStyleNm = C_STYLENAME_CHK
-                                .ValueAsNewRow = False
-                                .CanEditAsNewRow = True
-                            Case fldId.TikuNm
-                                .Retu = 22
-                                .Dan = 1
-                                .CellStyleNm = C_STYLENAME_TEXT
-                                .ValueAsNewRow = ""
-                            Case fldId.TekiNm
-                                .Retu = 23
-                                .Dan = 1
-                                .CellStyleNm = C_STYLENAME_TEXT
-                                .ValueAsNewRow = ""
-                            ' Any fldId below fld0Max_Dsp that has no Case above ends setup here.
-                            ' Adding a displayed member to fldId needs its own Case with Retu, Dan
-                            ' and style.
-                            Case Else
+							Case fldId.LOT_NO                 'LOTNo
+								.Retu = 14 : .Dan = 0
+								.CellStyleNm = C_STYLENAME_TEXT
+								.ValueAsNewRow = ""
+							Case fldId.LOT_RENBAN             'LOT連番
+								.Retu = 14 : .Dan = 1
+								.CellStyleNm = C_STYLENAME_TEXT
+								.ValueAsNewRow = ""
+								.IsSkip = True
+							Case fldId.G_TANKA_KBN            '原
+								.Retu = 15 : .Dan = 1
+								.CellStyleNm = C_STYLENAME_TEXT_MID
+								.ValueAsNewRow = ""
+							Case fldId.SUR_TANI_NM            '単位
+								.Retu = 16 : .Dan = 0
+								.CellStyleNm = C_STYLENAME_TEXT
+								.ValueAsNewRow = ""
+							Case fldId.CHOKUSO_FL             '直送
+								.Retu = 16 : .Dan = 1
+								.CellStyleNm = C_STYLENAME_CHK
+								.ValueAsNewRow = False
+							Case fldId.SIR_NAGASA             '延べ長さ
+								.Retu = 17 : .Dan = 0
+								.CellStyleNm = C_STYLENAME_NAGASA
+								.ValueAsNewRow = 0D
+							Case fldId.SUR                    '仕入数量
+								.Retu = 17 : .Dan = 1
+								.CellStyleNm = C_STYLENAME_SIR_SUR
+								.ValueAsNewRow = 0D
+							Case fldId.TANKA                  '仕入単価
+								.Retu = 18 : .Dan = 1
+								.CellStyleNm = C_STYLENAME_TANKA
+								.ValueAsNewRow = 0D
+							Case fldId.KIN                    '仕入金額
+								.Retu = 19 : .Dan = 1
+								.CellStyleNm = C_STYLENAME_KIN
+								.ValueAsNewRow = 0D
+							Case fldId.BIKOU                  '備考
+								.Retu = 20 : .Dan = 0
+								.CellStyleNm = C_STYLENAME_TEXT
+								.ValueAsNewRow = ""
+							Case fldId.MILL_NO                'ミルシートNo
+								.Retu = 20 : .Dan = 1
+								.CellStyleNm = C_STYLENAME_TEXT
+								.ValueAsNewRow = ""
+							Case fldId.JYU_NO                 '受注No
+								.Retu = 21 : .Dan = 0
+								.CellStyleNm = C_STYLENAME_TEXT_RIGHT
+								.ValueAsNewRow = ""
+							Case fldId.JLINE_NO               '受注行No
+								.Retu = 21 : .Dan = 1
+								.CellStyleNm = C_STYLENAME_INTEGER_HIDE_ZERO
+								.ValueAsNewRow = 0
+							Case fldId.CHECK_MK               'ﾏｰｸ
+								.Retu = 22 : .Dan = 0
+								.CellStyleNm = C_STYLENAME_CHK
+								.ValueAsNewRow = False
+							Case fldId.HIN_SYU_RM             '種別
+								.Retu = 22 : .Dan = 1
+								.CellStyleNm = C_STYLENAME_TEXT
+								.ValueAsNewRow = ""
+							Case fldId.KAZEI_RM               '税区分
+								.Retu = 23 : .Dan = 1
+								.CellStyleNm = C_STYLENAME_TEXT
+								.ValueAsNewRow = ""
+							Case Else
+								PO_ErrMsg = "スプレッド項目情報の設定ロジックに不具合がありました。（→ SetSpdFldInfo）" & vbCrLf & "fldId列挙体の定義内容とSetSpdFldInfo関数の内部ロジックとの間で不整合が生じています。"
+								GoTo Err_Exit
+						End Select
 
-                                If (gunyUSE_KOUSA = FKDef.genmKyokaKbn.Nasi) Then
-                                    Select Case ii
-                                        Case fldId.Nagasa, fldId.Hutosa, fldId.Futosa, fldId.Takasa, fldId.TakasaKousa, fldId.HtuHukusuu1, fldId.Tani, fldId.HtuHukusuu2
-                                            '処理なし
-                                        Case Else
-                                            PO_ErrMsg = "スプレッド項目情報の設定ロジックに不具合がありました。（→ SetSpdFldInfo）" & vbCrLf & "fldId列挙体の定義内容とSetSpdFldInfo関数の内部ロジックとの間で不整合が生じています。"
+						If (.Retu + .ColSpan > m_SpdInfo.ColCnt_Dsp) Then
+							m_SpdInfo.ColCnt_Dsp = .Retu + .ColSpan
+							m_SpdInfo.ColCnt_All = .Retu + .ColSpan
+						End If
 
-                                            GoTo Err_Exit
-                                    End Select
-                                Else
-                                    PO_ErrMsg = "スプレッド項目情報の設定ロジックに不具合がありました。（→ SetSpdFldInfo）" & vbCrLf & "fldId列挙体の定義内容とSetSpdFldInfo関数の内部ロジックとの間で不整合が生じています。"
+					End With
 
-                                    GoTo Err_Exit
-                                End If
-                        End Select
+				Next
 
-                        ' This keeps the widest right edge seen so far. For example, Sunpou at
-                        ' Retu 4 with ColSpan 6 reaches column 10. ColCnt_All is kept equal to
-                        ' ColCnt_Dsp in this loop, so the hidden columns begin right after the
-                        ' last displayed one.
-                        If (.Retu + .ColSpan > m_SpdInfo.ColCnt_Dsp) Then
-                            m_SpdInfo.ColCnt_Dsp = .Retu + .ColSpan
-                            m_SpdInfo.ColCnt_All = .Retu + .ColSpan
-                        End If
+				'----------------------------------------
+				'スプレッド不可視部分 (三段ずつ詰めて、表示列の右に置く)
+				'----------------------------------------
+				Dim intRet As Integer = m_SpdInfo.ColCnt_Dsp
+				Dim intDan As Integer = -1
+				For ii As Integer = fldId.Count_Dsp To fldId.Count_All - 1
 
-                    End With
+					intDan += 1
+					If intDan > 2 Then
+						intDan = 0
+						intRet += 1
+					End If
 
-                Next
+					With .Fld(ii)
+						.Initialize()
+						.Nm = CType(ii, fldId).ToString
+						.Retu = intRet
+						.Dan = intDan
+						.IsDisp = False
+						.IsSkip = True
 
-                '----------------------------------------
-                'スプレッド不可視部分
-                '----------------------------------------
-                Dim intRet As Integer
-                Dim intDan As Integer
-                ' Hidden fields are packed three to a column, starting at the first column past
-                ' the displayed area. Starting Dan at -1 makes the first hidden field land on Dan
-                ' 0.
-                intRet = m_SpdInfo.ColCnt_Dsp
-                intDan = -1
-                For ii As Integer = fldId.fld0Max_Dsp To fldId.flgMax_All - 1
+						Select Case ii
+							Case fldId.DENKU_CD, fldId.KAZEI_CD, fldId.HIN_SYU_CD, fldId.Hin_JIGYOU_CD
+								.CellStyleNm = C_STYLENAME_TEXT
+								.ValueAsNewRow = ""
+							Case fldId.ZEIOFF, fldId.ZEI, fldId.NyuukaKin_Other, fldId.HtuKin
+								.CellStyleNm = C_STYLENAME_KIN
+								.ValueAsNewRow = 0D
+							Case fldId.NyuukaInsu_Other, fldId.HtuInsu
+								.CellStyleNm = C_STYLENAME_SUR
+								.ValueAsNewRow = 0D
+							Case fldId.NyuukaJur_Other, fldId.HtuJur
+								.CellStyleNm = C_STYLENAME_JUR
+								.ValueAsNewRow = 0D
+							Case fldId.NyuukaNagasa_Other, fldId.HtuNagasa
+								.CellStyleNm = C_STYLENAME_NAGASA
+								.ValueAsNewRow = 0D
+							Case fldId.HMeiNoukiYmd
+								.CellStyleNm = C_STYLENAME_YMD
+								.ValueAsNewRow = Nothing
+							Case fldId.Kou_HIJYU
+								.CellStyleNm = C_STYLENAME_HIJYU
+								.ValueAsNewRow = 0D
+							Case fldId.Hyo_METUKE
+								.CellStyleNm = C_STYLENAME_METUKE
+								.ValueAsNewRow = 0D
+							Case Else
+								.CellStyleNm = C_STYLENAME_INTEGER
+								.ValueAsNewRow = 0
+						End Select
 
-                    intDan += 1
-                    ' After Dan 2 the next field moves to the next column. For example, with
-                    ' ColCnt_Dsp at 24 the first three hidden fields go to column 24 rows 0 to 2,
-                    ' and the fourth goes to column 25 row 0.
-                    If intDan > 2 Then
-                        intDan = 0
-                        intRet += 1
-                    End If
+						If (.Retu + 1 > m_SpdInfo.ColCnt_All) Then
+							m_SpdInfo.ColCnt_All = .Retu + 1
+						End If
+					End With
 
-                    With .Fld(ii)
+				Next
 
-                        .Initialize()
-                        .Nm = CType(ii, fldId).ToString
-                        .Retu = intRet
-                        .Dan = intDan
-                        ' Hidden fields are never shown and the cursor skips them. They keep
-                        ' working values per row under the style set below.
-                        .IsDisp = False
-                        .IsSkip = True
-                        .CanEditAsNewRow = False
+			End With
 
-                        Select Case ii
-                            Case fldId.SokuinjiLabelkofu                '即時ラベル
-                                .CellStyleNm = C_STYLENAME_INTEGER
-                                .ValueAsNewRow = 0
-                            Case fldId.JuchuMi                           '受注フラグ
-                                .CellStyleNm = C_STYLENAME_INTEGER
-                                .ValueAsNewRow = 0
-                            Case fldId.KousaBairitsu                      '誤差倍率
-                                .CellStyleNm = C_STYLENAME_INTEGER
-                                ' This is the only hidden field whose new-row value is negative.
-                                ' Keep -1 here if this block is copied or reordered.
-                                .ValueAsNewRow = -1
-                            Case fldId.FutosaNisankakuSiji                 '布幅二等辺三角形使用区分
-                                .CellStyleNm = C_STYLENAME_INTEGER
-                                .ValueAsNewRow = 0
-                            Case fldId.HtuKihonAppendDelFl               '発注時の基本明細追加・削除
-                                .CellStyleNm = C_STYLENAME_INTEGER
-                                .ValueAsNewRow = 0
-                            Case fldId.SokuinjiSonotaBikoSeisei          '即時 その他備考の整形
-                                .CellStyleNm = C_STYLENAME_INTEGER
-                                .ValueAsNewRow = 0
-                            Case fldId.BairituHukasaFl                   '倍率 不可視情報 不可視通常全容 例)3×5
-                                .CellStyleNm = C_STYLENAME_INTEGER
-                                .ValueAsNewRow = 0
-                            Case fldId.ZenGokei                         '全容 合計部
-                                .CellStyleNm = C_STYLENAME_INTEGER
-                                .ValueAsNewRow = 0
-                            Case fldId.SuuryouTani                     '数量 数量単位(枚、板等)
-                                .CellStyleNm = C_STYLENAME_TEXT
-                                .ValueAsNewRow = ""
-                            Case fldId.PalletNo                          'パレットNo
-                                .CellStyleNm = C_STYLENAME_TEXT
-                                .ValueAsNewRow = ""
-                            Case fldId.SirSurKansan                    '仕入数 換算後数量(小数点3位まで)　設定不要
-                                .CellStyleNm = C_STYLENAME_INTEGER
-                                .ValueAsNewRow = 0
-                            Case fldId.SirSurTanni                     '仕入数 換算後数量単位　設定不要
-                                .CellStyleNm = C_STYLENAME_KIN
-                                .ValueAsNewRow = Decimal.Zero
-                            Case fldId.SirTankaTanni                   '仕入 原価単位　C級単価
-                                .CellStyleNm = C_STYLENAME_KIN
-                                .ValueAsNewRow = Decimal.Zero
-                            Case fldId.SirBikoOptionA                 '仕入備考 フリー備考A
-                                .CellStyleNm = C_STYLENAME_TEXT
-                                .ValueAsNewRow = ""
-                            Case fldId.SirBikoOptionB                   '仕入備考 フリー備考B
-                                .CellStyleNm = C_STYLENAME_TEXT
-                                .ValueAsNewRow = ""
-                            Case fldId.NyuukaFl                          '入荷フラグ
-                                .CellStyleNm = C_STYLENAME_INTEGER
-                                .ValueAsNewRow = FKDef.genmNyuukaFl.Mi
-                            Case fldId.MotoGyo                           '元行
-                                .CellStyleNm = C_STYLENAME_INTEGER
-                                .ValueAsNewRow = 0
-                            Case fldId.MotoSur                           '元数量
-                                .CellStyleNm = C_STYLENAME_SUR
-                                .ValueAsNewRow = Decimal.Zero
-                            Case fldId.MotoJur                           '元重量
-                                .CellStyleNm = C_STYLENAME_JUR
-                                .ValueAsNewRow = Decimal.Zero
-                            Case fldId.MotoNagasa                        '元長さ
-                                .CellStyleNm = C_STYLENAME_NAGASA
-                                .ValueAsNewRow = Decimal.Zero
-                            Case fldId.MotoKin                           '元金額
-                                .CellStyleNm = C_STYLENAME_KIN
-                                .ValueAsNewRow = Decimal.Zero
-                            Case fldId.NyuukaYmd                         '入荷日
-                                .CellStyleNm = C_STYLENAME_YMD
-                                .ValueAsNewRow = ""
-                            Case fldId.NyuukaSur                         '入荷数量
-                                .CellStyleNm = C_STYLENAME_SUR
-                                .ValueAsNewRow = Decimal.Zero
-                            Case fldId.NyuukaJur                         '入荷重量
-                                .CellStyleNm = C_STYLENAME_JUR
-                                .ValueAsNewRow = Decimal.Zero
-                            Case fldId.NyuukaNagasa                      '入荷長さ
-                                .CellStyleNm = C_STYLENAME_NAGASA
-                                .ValueAsNewRow = Decimal.Zero
-                            Case fldId.NyuukaKin                         '入荷金額
-                                .CellStyleNm = C_STYLENAME_KIN
-                                .ValueAsNewRow = Decimal.Zero
-                            Case fldId.NyuukaBiko                        '入荷備考
-                                .CellStyleNm = C_STYLENAME_TEXT
-                                .ValueAsNewRow = ""
-                            Case fldId.NyuukaSu                          '入荷数
-                                .CellStyleNm = C_STYLENAME_INTEGER
-                                .ValueAsNewRow = 0
-                            Case fldId.GenkaZairyouhi                          '在庫要否
-                                .CellStyleNm = C_STYLENAME_INTEGER
-                                .ValueAsNewRow = FKDef.genmZaikoYouhi.NotNeed
-                            Case fldId.SuuryouKanriKbn              '数量管理区分(0:数量管理無し,1:数量管理有り)
-                                .CellStyleNm = C_STYLENAME_INTEGER
-                                .ValueAsNewRow = FKDef.genmSurKanriKbn.KanriSur
-                            Case fldId.LotFl                        'ロット区分(0:通常,1:LOT即納)
-                                .CellStyleNm = C_STYLENAME_INTEGER
-                                .ValueAsNewRow = FKDef.genmLotFl.Normal
-                            Case fldId.HachuTaniSu                  '発注単位数
-                                .CellStyleNm = C_STYLENAME_INTEGER
-                                .ValueAsNewRow = 0
-                            Case fldId.HachuTaniSuSiji             '発注単位指示数
-                                .CellStyleNm = C_STYLENAME_INTEGER
-                                .ValueAsNewRow = 0
-                            Case fldId.HachuTaniSuKbn              '発注単位区分
-                                .CellStyleNm = C_STYLENAME_INTEGER
-                                .ValueAsNewRow = 0
-                            Case fldId.JyutyubiKbn, fldId.SunpouKousaSuu    '受注日入力区分、寸法誤差数
-                                .CellStyleNm = C_STYLENAME_INTEGER
-                                .ValueAsNewRow = 0
+			SetSpdInfo = 0
+		Catch ex As Exception
+			Dim sf As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
+			PO_ErrMsg = ex.Message & vbCrLf & vbCrLf _
+						& sf.GetMethod().ReflectedType.ToString & vbCrLf _
+						& sf.GetMethod().Name
 
-                            Case fldId.HijyuSuMi                    '非活性数(未出荷)
-                                .CellStyleNm = C_STYLENAME_HIJYU
-                                .ValueAsNewRow = 0
-                            Case fldId.MetukeSuMi
-                                .CellStyleNm = C_STYLENAME_METUKE
-                                .ValueAsNewRow = 0
-                            Case fldId.JurHsuFl                    '重量端数出荷
-                                .CellStyleNm = C_STYLENAME_INTEGER
-                                .ValueAsNewRow = FKDef.genmJurHsuFl.MarumeJis
-                            Case fldId.EdiZaikoHikiateSu                      'EDI在庫引当数
-                                .CellStyleNm = C_STYLENAME_INTEGER
-                                .ValueAsNewRow = 0
-                            Case Else
-                                ' Every fldId from fld0Max_Dsp up to flgMax_All - 1 needs a Case
-                                ' here. A missing one stops setup with this message, and the
-                                ' function returns -255.
-                                PO_ErrMsg = "スプレッド項目情報の設定ロジックに不具合がありました。（→ SetSpdFldInfo）" & vbCrLf & "fldId列挙体の定義内容とSetSpdFldInfo関数の内部ロジックとの間で不整合が生じています。"
+		End Try
 
-                                GoTo Err_Exit
-
-                        End Select
-
-                        ' Each hidden field takes one column, so the total grows to the last
-                        ' hidden column plus one.
-                        If (.Retu + 1 > m_SpdInfo.ColCnt_All) Then
-                            m_SpdInfo.ColCnt_All = .Retu + 1
-                        End If
-
-
-                    End With
-
-                Next
-
-            End With
-
-            ' This is reached only when every field matched a Case. A jump to Err_Exit or an
-            ' exception leaves the -255 set at the start.
-            SetSpdInfo = 0
-        Catch ex As Exception
-            ' Frame 0 of a new StackTrace is the current method, so the message names this class
-            ' and method after the exception text.
-            Dim sf As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
-            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf _
-                        & sf.GetMethod().ReflectedType.ToString & vbCrLf _
-                        & sf.GetMethod().Name
-
-        End Try
-
-' The GoTo jumps from inside Try land here, skipping the success value and leaving the error text
-' in PO_ErrMsg.
 Err_Exit:
 
     End Function
@@ -578,7 +324,7 @@ Err_Exit:
 
                 ' Dan and Retu here are the positions set in SetSpdInfo. That function must run
                 ' before this one, or Fld has no positions to clear.
-                With m_SpdInfo.Fld(fldId.RiyouNm)
+                With m_SpdInfo.Fld(fldId.LOT_NO)
                     .IsYuko = False
                     .IsDisp = False
                     .IsSkip = True
@@ -587,7 +333,7 @@ Err_Exit:
                     spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""
                 End With
 
-                With m_SpdInfo.Fld(fldId.Riyou)
+                With m_SpdInfo.Fld(fldId.LOT_RENBAN)
                     .IsYuko = False
                     .IsDisp = False
                     .IsSkip = True
@@ -601,21 +347,21 @@ Err_Exit:
             ' ColSpan 4 used under the same setting.
             If (gunyUSE_SUNPOU_3 = FKDef.genmKyokaKbn.Nasi) Then
 
-                With m_SpdInfo.Fld(fldId.TakasaNm)
+                With m_SpdInfo.Fld(fldId.SUNPOU_3)
                     .IsYuko = False
                     .IsDisp = False
                     .IsSkip = True
                     spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""
                 End With
 
-                With m_SpdInfo.Fld(fldId.TakasaKousa)
+                With m_SpdInfo.Fld(fldId.KOUSA_3_P)
                     .IsYuko = False
                     .IsDisp = False
                     .IsSkip = True
                     spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""
                 End With
 
-                With m_SpdInfo.Fld(fldId.HtuHukusuu1)
+                With m_SpdInfo.Fld(fldId.KOUSA_3_N)
                     .IsYuko = False
                     .IsDisp = False
                     .IsSkip = True
@@ -655,7 +401,7 @@ Err_Exit:
 
             PO_ErrMsg = ""
 
-            With m_SpdInfo.Fld(fldId.KikakuNm)
+            With m_SpdInfo.Fld(fldId.KIKAKU)
                 ' The Kikaku column caption comes from a setting rather than a fixed label, and it
                 ' is written every time this runs.
                 spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = gstrKIKAKU_TITLE
@@ -664,7 +410,7 @@ Err_Exit:
             ' Any value other than Ari hides the column, including an unset value.
             If (gunyUSE_SOUKO <> FKDef.genmKyokaKbn.Ari) Then
                 '倉庫機能を使用しない時
-                With m_SpdInfo.Fld(fldId.SokoChozoNm)
+                With m_SpdInfo.Fld(fldId.SOUKO_CD)
                     .IsYuko = False
                     .IsDisp = False
                     .IsSkip = True
@@ -694,13 +440,13 @@ Err_Exit:
             ' hidden.
             If (gkinoSIR_USE_JYUNO = False) Then
                 '受注№を使用しない時
-                With m_SpdInfo.Fld(fldId.JyutyuNo)
+                With m_SpdInfo.Fld(fldId.JYU_NO)
                     .IsDisp = False
                     .IsSkip = True
                     spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""
                 End With
 
-                With m_SpdInfo.Fld(fldId.JyutyuGyo)
+                With m_SpdInfo.Fld(fldId.JLINE_NO)
                     .IsDisp = False
                     .IsSkip = True
                     spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""
@@ -749,14 +495,14 @@ Err_Exit:
 
                 ' IsYuko is cleared together with IsDisp and IsSkip, so the field is hidden,
                 ' skipped by the cursor and marked not valid.
-                With m_SpdInfo.Fld(fldId.HtuNoMei)
+                With m_SpdInfo.Fld(fldId.HTU_NO)
                     .IsYuko = False
                     .IsDisp = False
                     .IsSkip = True
                     spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""
                 End With
 
-                With m_SpdInfo.Fld(fldId.HtuRen)
+                With m_SpdInfo.Fld(fldId.HLINE_NO)
                     .IsYuko = False
                     .IsDisp = False
                     .IsSkip = True

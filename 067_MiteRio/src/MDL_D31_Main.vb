@@ -22,6 +22,13 @@ Module MDL_D31_Main
     Public g_Settei As typSettei = Nothing
     ''' <summary>税率ごとの集計</summary>
     Public g_TotalByZeirit As New List(Of typTotalByZeirit)
+    ''' <summary>メモ画面 (FRM_D31_002) とやり取りする伝票メモ</summary>
+    Public g_sMemo As String = ""
+
+    ''' <summary>合計再計算 (RefreshTotal) の結果区分</summary>
+    Public Enum eMsgKbn As Integer
+        OVER_FLOW = -3      ' 金額が入力範囲を超えた
+    End Enum
 
     '==========================================================================================
     '''   <summary>
@@ -88,10 +95,14 @@ Module MDL_D31_Main
         Public Old_DATA_NO As Integer
         Public Old_SIRSK_CD As String
         Public Old_SIHSK_CD As String
+        Public Old_SIRSK_NM1 As String
+        Public Old_SIRSK_NM2 As String
         Public Old_TAX_PROC_FL As genmTaxProcFl
         Public Old_GENKAKE_FL As genmGenKakeFl
 
         Public New_SIRSK_CD As String
+        Public New_SIRSK_NM1 As String
+        Public New_SIRSK_NM2 As String
         Public New_TAX_PROC_FL As genmTaxProcFl
         Public New_GENKAKE_FL As genmGenKakeFl
     End Structure
@@ -106,17 +117,30 @@ Module MDL_D31_Main
     Public Structure typTotalByZeirit
         Dim ZEIRIT As Decimal
         Dim KAZEI_CD As String
+        Dim KAZEI_RM As String
         Dim KIN As Decimal
         Dim ZEIOFF As Decimal
         Dim ZEI As Decimal
         Dim IKKATUZEI As Decimal
         Dim HasuuZei As Decimal
+        Dim Kake_LineCnt As Integer
         Dim Kake_KIN As Decimal
+        Dim Kake_ZEIOFF As Decimal
+        Dim Kake_ZEI As Decimal
         Dim Kake_IKKATUZEI As Decimal
         Dim Kake_HasuuZei As Decimal
+        Dim Syokeihi_LineCnt As Integer
         Dim Syokeihi_KIN As Decimal
+        Dim Syokeihi_ZEIOFF As Decimal
+        Dim Syokeihi_ZEI As Decimal
         Dim Syokeihi_IKKATUZEI As Decimal
         Dim Syokeihi_HasuuZei As Decimal
+        Public Sub Initialize()
+            ZEIRIT = 0 : KAZEI_CD = "" : KAZEI_RM = ""
+            KIN = 0 : ZEIOFF = 0 : ZEI = 0 : IKKATUZEI = 0 : HasuuZei = 0
+            Kake_LineCnt = 0 : Kake_KIN = 0 : Kake_ZEIOFF = 0 : Kake_ZEI = 0 : Kake_IKKATUZEI = 0 : Kake_HasuuZei = 0
+            Syokeihi_LineCnt = 0 : Syokeihi_KIN = 0 : Syokeihi_ZEIOFF = 0 : Syokeihi_ZEI = 0 : Syokeihi_IKKATUZEI = 0 : Syokeihi_HasuuZei = 0
+        End Sub
     End Structure
 #End Region
 

@@ -1109,7 +1109,7 @@ PROC_EXIT:
                 .DataNo_Fr = PI_DataNo
                 .DataNo_To = PI_DataNo
             End With
-            SqlStr = MakeSqlRead(PI_GetHdOnly)
+            SqlStr = MakeSqlRead_D11(PI_GetHdOnly)
             ds = New DataSet
             RtnCom01 = m_Com01.ExecuteAdapter(SqlStr, ds, "")
             If RtnCom01 <> Com01Def.Com01Err.Ok Then
@@ -1129,7 +1129,7 @@ PROC_EXIT:
             dtR = dt.Rows(0)
             ' The header is taken from the first row only. Every row, including the first, then
             ' adds its own detail line.
-            SetToStructHd(dtR, PO_Struct)
+            SetToStructHd_D11(dtR, PO_Struct)
             If Not PI_GetHdOnly Then
                 For i = 0 To dt.Rows.Count - 1
                     dtR = dt.Rows(i)

@@ -1,3 +1,6 @@
+Imports System.ComponentModel
+Imports System.Reflection
+Imports System.Windows.Forms
 Imports Xunit
 
 ''' <summary>
@@ -21,11 +24,21 @@ Public Class D31Tests
         FK01.gcnnMain.ExecuteAdapter("SELECT DATA_NO, EIQ_NO FROM C03_SAIBANOYA WHERE KAISYA_CD = '0001' AND DEN_BNR_CD = '1'", ds, "")
         m_C03DataNo = CInt(ds.Tables(0).Rows(0)("DATA_NO"))
         m_C03EiqNo = CInt(ds.Tables(0).Rows(0)("EIQ_NO"))
-        FK01.gcnnMain.RunSql("INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_NM1, SIRSK_RM, SIHSK_CD, SIYO_KBN) VALUES ('0001', '" & C_SIRSK & "', N'テスト仕入先', N'テスト仕入先', '" & C_SIRSK & "', 1)")
+        FK01.gcnnMain.RunSql("INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_NM1, SIRSK_RM, SIHSK_CD, SIYO_KBN, SIME_YMD1, GENKAKE_FL) VALUES ('0001', '" & C_SIRSK & "', N'テスト仕入先', N'テスト仕入先', '" & C_SIRSK & "', 1, 99, 1)")
         FK01.gcnnMain.RunSql("INSERT INTO M50_SOUKO (KAISYA_CD, SOUKO_CD, SOUKO_NM, SOUKO_RM) VALUES ('0001', 'TD31', N'テスト倉庫', N'テスト倉庫')")
-        FK01.gcnnMain.RunSql("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM) VALUES ('0001', 'TD31HINA', N'テスト品A'), ('0001', 'TD31HINB', N'テスト品B')")
+        FK01.gcnnMain.RunSql("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, SIYO_KBN) VALUES ('0001', 'TD31HINA', N'テスト品A', 1), ('0001', 'TD31HINB', N'テスト品B', 1)")
+        '仕入の課税区分 (db/50_D31.sql の行。まだ無ければテストの間だけ置く)
+        ds = Nothing
+        FK01.gcnnMain.ExecuteAdapter("SELECT KAZEI FROM M01_KAZEI_HD WHERE KAZEI = '101'", ds, "")
+        If ds.Tables(0).Rows.Count = 0 Then
+            m_KazeiAdded = True
+            FK01.gcnnMain.RunSql("INSERT INTO M01_KAZEI_HD (KAZEI, HUKBN, KAZEI_NM, KAZEI_RM, SIKBN, SIYO_KBN, ZEIBUN, ZEIRIT_KBN, INPMAN) VALUES ('101', 1, N'課税仕入10%', N'仕10', 1, 1, 2, '01', '9999')")
+            FK01.gcnnMain.RunSql("INSERT INTO M01_KAZEI_BD (END_YMD, KAZEI, SEKOU, TIHOURT, ZEIRIT, INPMAN) VALUES ('99991231', '101', '20191001', 0, 10, '9999')")
+        End If
         m_Cls = New CLS_D31_Sir(FK01.gcnnMain)
     End Sub
+
+    Private m_KazeiAdded As Boolean = False
 
     Private Sub Cleanup()
         Dim sel As String = "SELECT DATA_NO FROM D31_SIR_HD WHERE KAISYA_CD = '0001' AND SIRSK_CD = '" & C_SIRSK & "'"
@@ -34,6 +47,8 @@ Public Class D31Tests
         FK01.gcnnMain.RunSql("DELETE FROM DR31_SIR_HD_LOG WHERE KAISYA_CD = '0001' AND SIRSK_CD = '" & C_SIRSK & "'")
         FK01.gcnnMain.RunSql("DELETE FROM D31_SIR_HD WHERE KAISYA_CD = '0001' AND SIRSK_CD = '" & C_SIRSK & "'")
         FK01.gcnnMain.RunSql("DELETE FROM R23_KESAI_YOTEI WHERE KAISYA_CD = '0001' AND SIHSK_CD = '" & C_SIRSK & "'")
+        FK01.gcnnMain.RunSql("DELETE FROM R21_SIRSHA WHERE KAISYA_CD = '0001' AND SIHSK_CD = '" & C_SIRSK & "'")
+        FK01.gcnnMain.RunSql("DELETE FROM R22_SIHA WHERE KAISYA_CD = '0001' AND SIHSK_CD = '" & C_SIRSK & "'")
         FK01.gcnnMain.RunSql("DELETE FROM R31_SOUKO_HIN WHERE KAISYA_CD = '0001' AND SOUKO_CD = 'TD31'")
         FK01.gcnnMain.RunSql("DELETE FROM R32_YUKO_SOUKO_HIN WHERE KAISYA_CD = '0001' AND SOUKO_CD = 'TD31'")
         FK01.gcnnMain.RunSql("DELETE FROM M52_HIN WHERE KAISYA_CD = '0001' AND HIN_CD IN ('TD31HINA', 'TD31HINB')")
@@ -43,6 +58,14 @@ Public Class D31Tests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Cleanup()
+        If m_old IsNot Nothing Then
+            FK01.gstrPgID = m_old(0) : FK01.gstrMyPgIniFullPath = m_old(1) : FK01.gstrAddParam = m_oldAddParam
+            FK01.glngKyokaKbn = m_oldKyoka
+        End If
+        If m_KazeiAdded Then
+            FK01.gcnnMain.RunSql("DELETE FROM M01_KAZEI_BD WHERE KAZEI = '101'")
+            FK01.gcnnMain.RunSql("DELETE FROM M01_KAZEI_HD WHERE KAZEI = '101'")
+        End If
         If m_C03DataNo >= 0 Then
             FK01.gcnnMain.RunSql("UPDATE C03_SAIBANOYA SET DATA_NO = " & m_C03DataNo & ", EIQ_NO = " & m_C03EiqNo & " WHERE KAISYA_CD = '0001' AND DEN_BNR_CD = '1'")
         End If
@@ -99,5 +122,160 @@ Public Class D31Tests
         hd.DEN_NO = 999999999   '支払時一括消費税伝票
         Assert.NotEqual(0, m_Cls.InsertOneDenpyo(hd, FK01.gcnnMain.GetSvrTime(False), True, msg, wrn, True))
         Assert.Contains("InsertOneDenpyo_IkkatuZei", msg)
+    End Sub
+
+    '---------------------------------------------------------------------------------------------
+    ' 画面 (FRM_D31_001) の手順で: 仕入先入力 → 明細２行 → 更新(SubDataInsert と同じ順: ReadSpdToList → ErrCheck_2 →
+    ' ReadHdControlsToStruct → UpdateBdList → SetYoteiData_Tudo → bgwKousin_DoWork) → 読込(SubModeQuickEdit_2) →
+    ' 修正 → 削除。Private なので reflection で呼ぶ。
+    '---------------------------------------------------------------------------------------------
+    Private Shared Function CallForm(ByVal f As Form, ByVal name As String, ByVal ParamArray args() As Object) As Object
+        Return f.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, args)
+    End Function
+
+    Private Shared Function FieldOf(ByVal f As Form, ByVal name As String) As Object
+        Return f.GetType().GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)
+    End Function
+
+    ''' <summary>更新ボタンと同じ手順で画面の内容を登録・修正・削除する (ワーカーの DoWork を同じスレッドで)</summary>
+    Private Shared Sub Kousin(ByVal f As FRM_D31_001, ByVal PI_TaskType As String, ByVal PI_ReadScreen As Boolean)
+        Dim a() As Object
+        If PI_ReadScreen Then
+            a = {""} : Assert.True(CInt(CallForm(f, "ReadSpdToList", a)) = 0, CStr(a(0)))
+            Dim c() As Object = {Nothing, -1, -1, ""}
+            Assert.True(CInt(CallForm(f, "ErrCheck_2", c)) = 0, CStr(c(3)))
+            a = {""} : Assert.True(CInt(CallForm(f, "ReadHdControlsToStruct", a)) = 0, CStr(a(0)))
+            a = {""} : Assert.True(CInt(CallForm(f, "UpdateBdList", a)) = 0, CStr(a(0)))
+            a = {""} : Assert.True(CInt(CallForm(f, "SetYoteiData_Tudo", a)) = 0, CStr(a(0)))
+        End If
+        Dim fi As FieldInfo = f.GetType().GetField("m_BgKousin", BindingFlags.Instance Or BindingFlags.NonPublic)
+        Dim bg As ValueType = CType(fi.GetValue(f), ValueType)   'ValueType で持つ (Object だと VB が値をコピーして SetValue が効かない)
+        Dim tt As FieldInfo = bg.GetType().GetField("TaskType")
+        tt.SetValue(bg, [Enum].Parse(tt.FieldType, PI_TaskType))
+        bg.GetType().GetField("MntYmd").SetValue(bg, FK01.gcnnMain.GetSvrTime(False))
+        fi.SetValue(f, bg)
+        CallForm(f, "bgwKousin_DoWork", Nothing, Nothing)
+        bg = CType(fi.GetValue(f), ValueType)
+        Assert.True(bg.GetType().GetField("Result").GetValue(bg).ToString() = "Ok", CStr(bg.GetType().GetField("ErrMsg").GetValue(bg)))
+        Assert.Equal(PI_TaskType, bg.GetType().GetField("TaskType").GetValue(bg).ToString())
+    End Sub
+
+    ''' <summary>画面の Load が読む FK01 の値を、メニューから 9999 で起動したときと同じにする (Dispose で戻す)</summary>
+    Private Sub PrepareForm()
+        Dim msg As String = ""
+        Assert.True(FK01.FK01_GetUnyoInfoComm(msg) = 0, msg)
+        m_old = {FK01.gstrPgID, FK01.gstrMyPgIniFullPath}
+        m_oldAddParam = FK01.gstrAddParam
+        m_oldKyoka = FK01.glngKyokaKbn
+        FK01.gstrPgID = MDL_D31_Main.C_PG_ID
+        FK01.gstrAddParam = New String() {}
+        FK01.glngKyokaKbn = FK01.GC_KENGEN_MASK_ALL
+        FK01.gstrMyPgIniFullPath = IO.Path.Combine(ProgramRunner.RootDir, "Temp", "D31Test.ini")
+    End Sub
+
+    Private m_old() As String = Nothing
+    Private m_oldAddParam() As String
+    Private m_oldKyoka As Integer
+
+    <Fact>
+    Public Sub The_form_registers_two_lines_reads_them_back_changes_and_deletes_the_slip()
+        Dim msg As String = ""
+        PrepareForm()
+        Using f As New FRM_D31_001()
+            f.Show()
+            '仕入先 (txtSirskCd_KeyDown の Enter: Validating → SubModeAdd_2)
+            f.txtSirskCd.Text = C_SIRSK
+            f.txtSirskCd.Modified = True
+            CallForm(f, "txtSirskCd_Validating", f.txtSirskCd, New CancelEventArgs())
+            Assert.Equal("テスト仕入先", f.txtSirskNm1.Text.Trim())
+            CallForm(f, "SubModeAdd_2")
+            '支払締日は仕入先の締日 (99:末日) から SubModeAdd_2 が置く
+            Dim d As Date = CDate(f.txtDenYmd.Value)
+            Assert.Equal(New Date(d.Year, d.Month, Date.DaysInMonth(d.Year, d.Month)), CDate(f.txtSimeYmd.Value))
+            f.txtTanCd.Text = "0001"     '担当者
+            '明細２行 (表示と同じ SetSpdFromList で置く)
+            Dim lst As New List(Of CLS_D31_Sir.gtypSirBd)
+            For i As Integer = 1 To 2
+                Dim bd As New CLS_D31_Sir.gtypSirBd
+                bd.Initialize()
+                bd.LINE_NO = i : bd.DENKU_CD = "110" : bd.DENKU_RM = "仕入" : bd.SOUKO_CD = "TD31" : bd.SOUKO_RM = "テスト倉庫"
+                bd.HIN_CD = If(i = 1, "TD31HINA", "TD31HINB") : bd.HIN_NM1 = If(i = 1, "テスト品A", "テスト品B")
+                bd.G_TANKA_KBN = "P" : bd.INSU = i : bd.SUR = i : bd.TANKA = 100 : bd.KIN = 100 * i
+                bd.KAZEI_CD = "101" : bd.KAZEI_RM = "仕10" : bd.ZEIRIT = 10
+                lst.Add(bd)
+            Next
+            Dim a() As Object = {lst, ""}
+            Assert.True(CInt(CallForm(f, "SetSpdFromList", a)) = 0, CStr(a(1)))
+            '合計 (明細を入れたときと同じく RefreshTotal)
+            Assert.Equal(0, CInt(CallForm(f, "RefreshTotal", -1)))
+            Assert.Equal("300", f.lblInpKinSum.Text.Replace(",", "").Trim())
+            Kousin(f, "DataInsert", True)
+            Dim hd As CLS_D31_Sir.gtypSirHd = CType(FieldOf(f, "m_SirNew"), CLS_D31_Sir.gtypSirHd)
+            Dim ds As DataSet = Nothing
+            FK01.gcnnMain.ExecuteAdapter("SELECT HIN_CD, KIN FROM D32_SIR_BD WHERE KAISYA_CD = '0001' AND DATA_NO = " & hd.DATA_NO & " ORDER BY MEI_SEQ", ds, "")
+            Assert.Equal(2, ds.Tables(0).Rows.Count)
+            Assert.Equal("TD31HINB", CStr(ds.Tables(0).Rows(1)("HIN_CD")).Trim())
+            Assert.Equal(200D, CDec(ds.Tables(0).Rows(1)("KIN")))
+
+            '読込 (伝票No から: SubModeQuickEdit_2(DATA_NO, Edit_2))
+            Dim modeType As Type = f.GetType().GetNestedType("MyMode", BindingFlags.NonPublic)
+            CallForm(f, "SubModeQuickEdit_2", hd.DATA_NO, [Enum].Parse(modeType, "Edit_2"))
+            Assert.Equal(C_SIRSK, f.txtSirskCd.Text.Trim())
+            '修正: ２行目の備考 (fldId.BIKOU = 33、商品コード HIN_CD = 4)
+            Dim spdInfo As SpdComm2.gtypSpdInfo = CType(FieldOf(f, "m_SpdInfo"), SpdComm2.gtypSpdInfo)
+            Dim fBikou As SpdComm2.gtypSpdFldInfo = spdInfo.Fld(33)
+            Assert.Equal("TD31HINB", CStr(f.spd1_Main.Cells(spdInfo.DanSuu + spdInfo.Fld(4).Dan, spdInfo.Fld(4).Retu).Value).Trim())
+            f.spd1_Main.Cells(spdInfo.DanSuu + fBikou.Dan, fBikou.Retu).Value = "修正した"
+            Kousin(f, "DataUpdate", True)
+            ds = Nothing
+            FK01.gcnnMain.ExecuteAdapter("SELECT BIKOU FROM D32_SIR_BD WHERE KAISYA_CD = '0001' AND DATA_NO = " & hd.DATA_NO & " ORDER BY MEI_SEQ", ds, "")
+            Assert.Equal("修正した", CStr(ds.Tables(0).Rows(1)("BIKOU")).Trim())
+
+            '複写 (F10 SubF10Syori: 複写元を g_CopySetting に置き、複写先選択 FRM_D31_004 → SubModeCopyAdd_2 → 更新)
+            CallForm(f, "SubModeQuickEdit_2", hd.DATA_NO, [Enum].Parse(modeType, "Edit_2"))      '修正後の伝票を開き直す
+            Dim old As CLS_D31_Sir.gtypSirHd = CType(FieldOf(f, "m_SirOld"), CLS_D31_Sir.gtypSirHd)
+            With MDL_D31_Main.g_CopySetting
+                .Old_DATA_NO = old.DATA_NO : .Old_SIRSK_CD = old.SIRSK_CD : .Old_SIRSK_NM1 = old.SIRSK_NM1 : .Old_SIRSK_NM2 = old.SIRSK_NM2
+                .Old_TAX_PROC_FL = old.TAX_PROC_FL : .Old_GENKAKE_FL = old.GENKAKE_FL : .Old_SIHSK_CD = old.SIHSK_CD
+            End With
+            Using dlg As New FRM_D31_004(New CLS_M42_Sirsk(FK01.gcnnMain))
+                Assert.Equal(15, dlg.SetCopySirsk("", msg))          '複写先の仕入先は必須
+                Assert.True(dlg.SetCopySirsk(C_SIRSK, msg) = 0, msg)
+            End Using
+            Assert.Equal("テスト仕入先", MDL_D31_Main.g_CopySetting.New_SIRSK_NM1)
+            CallForm(f, "SubModeCopyAdd_2")
+            Kousin(f, "DataInsert", True)
+            Dim copyNo As Integer = CType(FieldOf(f, "m_SirNew"), CLS_D31_Sir.gtypSirHd).DATA_NO
+            Assert.NotEqual(hd.DATA_NO, copyNo)
+            ds = Nothing
+            FK01.gcnnMain.ExecuteAdapter("SELECT HIN_CD, BIKOU FROM D32_SIR_BD WHERE KAISYA_CD = '0001' AND DATA_NO = " & copyNo & " ORDER BY MEI_SEQ", ds, "")
+            Assert.Equal(2, ds.Tables(0).Rows.Count)
+            Assert.Equal("修正した", CStr(ds.Tables(0).Rows(1)("BIKOU")).Trim())
+
+            '削除 (SubModeQuickEdit_2(DATA_NO, Delete_2) → DataDelete)
+            CallForm(f, "SubModeQuickEdit_2", hd.DATA_NO, [Enum].Parse(modeType, "Delete_2"))
+            Kousin(f, "DataDelete", False)
+            Assert.Equal(15, m_Cls.GetOneDenpyo(hd.DATA_NO, New CLS_D31_Sir.gtypSirHd, msg, False, New List(Of CLS_D21_Htu.gtypNyuukaInfo)))
+            '終了(F12)は確認を出すので閉じずに破棄する
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub The_form_refuses_a_slip_without_its_closing_date()
+        Dim msg As String = ""
+        PrepareForm()
+        Using f As New FRM_D31_001()
+            f.Show()
+            f.txtSirskCd.Text = C_SIRSK
+            f.txtSirskCd.Modified = True
+            CallForm(f, "txtSirskCd_Validating", f.txtSirskCd, New CancelEventArgs())
+            CallForm(f, "SubModeAdd_2")
+            f.txtSimeYmd.Value = Nothing
+            Dim c() As Object = {Nothing, -1, -1, ""}
+            Assert.NotEqual(0, CInt(CallForm(f, "ErrCheck_2", c)))
+            Assert.Equal("支払締日を入力して下さい。", CStr(c(3)))
+            Assert.Same(f.txtSimeYmd, c(0))
+            '終了(F12)は確認を出すので閉じずに破棄する
+        End Using
     End Sub
 End Class

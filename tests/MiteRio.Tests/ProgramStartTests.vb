@@ -8,6 +8,8 @@ Public Class ProgramStartTests
 
     <Theory>
     <InlineData("M66")>
+    <InlineData("D31")>
+    <InlineData("D11")>
     <InlineData("D01")>
     <InlineData("D06")>
     <InlineData("D65")>
