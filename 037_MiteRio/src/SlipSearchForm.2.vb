@@ -140,7 +140,7 @@ Partial Public Class SlipSearchForm
             lblHinBnr6_Title.Text = gstrHIN_BNR6.Trim()
 
             '頭品種コンボセット
-            If FK04.FK04_SetCombo_HinSyu(True, "7", PO_ErrMsg, cboHinSyu) < 0 Then
+            If FK04.FK04_SetCombo_HinSyu(True, PO_ErrMsg, cboHinSyu) < 0 Then
                 GoTo EndRtn
             End If
 

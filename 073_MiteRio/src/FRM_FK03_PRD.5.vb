@@ -124,10 +124,10 @@ Partial Public Class FRM_FK03_PRD
 
             ' 品名規格(原料) 
             If Trim(Me.txtHinNm_Like.Text) <> "" Then
-                ' The character given by Chr(-32448) is replaced with a space so it also separates
+                ' The full-width space (ChrW(&H3000)) is replaced with a space so it also separates
                 ' keywords. Each non-empty keyword adds its own condition, so "ab cd" requires
                 ' both "ab" and "cd".
-                Dim strKey() As String = Trim(Me.txtHinNm_Like.Text.Replace(Chr(-32448), " "c)).Split(" "c)
+                Dim strKey() As String = Trim(Me.txtHinNm_Like.Text.Replace(ChrW(&H3000), " "c)).Split(" "c)
                 For Each strValue As String In strKey
                     ' Repeated separators produce empty pieces, and these are skipped instead of
                     ' becoming a match-all LIKE '%%'.
@@ -580,7 +580,7 @@ Partial Public Class FRM_FK03_PRD
 
                 ' 品名規格(原料) 
                 If Trim(Me.txtHinNm_Like.Text) <> "" Then
-                    Dim strKey() As String = Trim(Me.txtHinNm_Like.Text.Replace(Chr(-32448), " "c)).Split(" "c)
+                    Dim strKey() As String = Trim(Me.txtHinNm_Like.Text.Replace(ChrW(&H3000), " "c)).Split(" "c)
                     For Each strValue As String In strKey
                         If Trim(strValue) <> "" Then
                             strSQL.AppendLine(" ((LOWER(PBL.HIN_NM1) LIKE LOWER(N'%" & Com06_ForSql(Trim(strValue), False) & "%') COLLATE Japanese_CI_AI )  OR (LOWER(PBL.KIKAKU) LIKE LOWER(N'%" & Com06_ForSql(Trim(strValue), False) & "%') COLLATE Japanese_CI_AI )) AND ")

@@ -36,7 +36,7 @@ Partial Public Class OutputItemForm
             lblHinNm2Title.Text = FK01.gstrKIKAKU_TITLE
 
             'コンボボックス設定
-            FK04.FK04_SetCombo_HinSyu(True, "5", strMSG, New Object() {ProductTypeComboBox})
+            FK04.FK04_SetCombo_HinSyu(True, strMSG, New Object() {ProductTypeComboBox})
 
             '事業所(1)のコンボボックスセット
             FK04.FK04_SetCombo_Jigyou(True, strMSG, New Object() {BusinessComboBox})

@@ -187,4 +187,12 @@ Public Class D41Tests
             Assert.NotEqual("", CStr(args(1)))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub Slip_search_dialog_lists_the_item_kinds()
+        Using f As New SlipSearchForm(New SlipLookup.gtypFK03NskInitialCond)
+            Assert.NotEqual(DialogResult.Abort, f.DialogResult)
+            Assert.True(f.cboHinSyu.Items.Count > 1)
+        End Using
+    End Sub
 End Class
