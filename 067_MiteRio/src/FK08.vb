@@ -336,6 +336,10 @@ Public Module FK08
         Dim TAX_HSU_FL As genmTaxHsuFl              '消費税端数処理区分
         Dim KNG_HSU_FL As genmKngHsuFl              '金額端数処理区分
         Dim TOKHIN_TANKA_KBN As genmTokhinTankaKbn  '得意先商品単価区分
+        ' Merged from 072 (FK08Init.vb): customer short name and the rental price kind / rate.
+        Dim TOKSK_RM As String                      '得意先略名
+        Dim TKA_SYURUI_RENT As genmTokskTkaSyurui   '得意先単価種類(レンタル用)
+        Dim TKA_KAKE_RATE_RENT As Integer           '単価掛け率(レンタル用)
 		Dim USE_LASTTANKA As Boolean                '単価マスタの最終単価を使用するか？
 
 		''' <summary>
@@ -353,6 +357,9 @@ Public Module FK08
 			Me.KNG_HSU_FL = genmKngHsuFl.Down
 			Me.TOKHIN_TANKA_KBN = genmTokhinTankaKbn.TokHin
 			Me.USE_LASTTANKA = True
+			Me.TOKSK_RM = ""
+			Me.TKA_SYURUI_RENT = genmTokskTkaSyurui.HyojunUri
+			Me.TKA_KAKE_RATE_RENT = 100
 		End Sub
 
 	End Structure
@@ -2747,6 +2754,76 @@ USE_LASTTANKA_EXIT:
 
         Return ret
 
+    End Function
+
+#End Region
+
+#Region "Merged from 072 (FK08Main.vb): 販売品の単価取得・単価ダイアログ・最終仕入単価"
+
+    ''' <summary>
+    ''' 販売品の売上単価取得 (callers: D53 検収入力, D57): GetUriTnk for a quantity-priced product
+    ''' without delivery place, sizes, steel kind or shape. Returns GetUriTnk's result (0: OK).
+    ''' </summary>
+    Public Function GetUriTnk_Hanbai(ByVal PI_UriTnkArg As gtypFK08UriTnkArg,
+                                     ByVal PI_HinCd As String,
+                                     ByRef PO_UriTnk As Decimal,
+                                     ByRef PO_SourceTable As FK08GetUriTnk_SorceTable) As Integer
+        Return GetUriTnk(PI_UriTnkArg, "", PI_HinCd, 0, 0, 0, "", "", "", "", 0, 0, genmCutTnkKbn.None, PO_UriTnk, PO_SourceTable)
+    End Function
+
+    ''' <summary>
+    ''' 販売品の売上単価ダイアログ (callers: D53 検収入力, D57): ShowUriTnkBox for a quantity-priced
+    ''' product. PI_HinSyuBnr (the caller's item kind) is not used by the sales price sources.
+    ''' Returns 0 with PO_UriTnk set when a price was picked.
+    ''' </summary>
+    Public Function ShowUriTnkBox_Hanbai(ByRef PI_OwnerForm As System.Windows.Forms.Form,
+                                         ByVal PI_UriTnkArg As gtypFK08UriTnkArg,
+                                         ByVal PI_HinCd As String,
+                                         ByVal PI_HinSyuBnr As genmHinSyuBnr,
+                                         ByRef PO_UriTnk As Decimal) As Integer
+        Return ShowUriTnkBox(PI_OwnerForm, PI_UriTnkArg, PI_UriTnkArg.TOKSK_JIGYOU_CD, PI_UriTnkArg.TOKSK_RANK_CD, "", PI_HinCd,
+                             0, 0, 0, "", "", "", genmCutTnkKbn.None, 0, 0, 0, PO_UriTnk)
+    End Function
+
+    ''' <summary>
+    ''' 最終仕入単価 (callers: D53 検収入力, D57): the tax-excluded unit price of the newest purchase
+    ''' line of the product up to the cost base date, from slip kinds that update prices. No line is
+    ''' not an error: 0 with PO_LastSirTnk = 0. Returns -255 with PO_ErrMsg on failure.
+    ''' </summary>
+    Public Function FK08_GetLastSirTnk(ByVal PI_HinCd As String,
+                                       ByVal PI_GenkaKjnYmd As String,
+                                       ByRef PO_LastSirTnk As Decimal,
+                                       ByRef PO_ErrMsg As String) As Integer
+        Dim wDs As New DataSet
+        Try
+            PO_LastSirTnk = 0
+            PO_ErrMsg = ""
+            Dim wSQL As String = "SELECT TOP 1 SB.TANKA_ZEIOFF FROM D31_SIR_HD AS SH " &
+                "INNER JOIN D32_SIR_BD AS SB ON (SH.KAISYA_CD = SB.KAISYA_CD AND SH.DATA_NO = SB.DATA_NO) " &
+                "INNER JOIN C06_DENKU AS DN ON (SB.KAISYA_CD = DN.KAISYA_CD AND SB.DENKU_CD = DN.DENKU_CD) " &
+                "LEFT JOIN M62_HIN_SYU AS HS ON (SB.KAISYA_CD = HS.KAISYA_CD AND SB.HIN_SYU_CD = HS.HIN_SYU_CD) " &
+                "WHERE SB.HIN_CD = @HIN_CD AND ((HS.HIN_SYU_BNR IS NULL) OR (HS.HIN_SYU_BNR = @BNR)) AND DN.TANKA_UPD_FL <> 0 AND " &
+                "(@YMD = '' OR SH.DEN_YMD <= @YMD) AND SH.KAISYA_CD = @KAISYA_CD " &
+                "ORDER BY SH.DEN_YMD DESC, SH.DATA_NO DESC, SB.LINE_NO DESC, SB.MEI_SEQ DESC"
+            Dim wYmd As String = If(Trim(PI_GenkaKjnYmd) = "", "", Com06.Com06_99toDD(PI_GenkaKjnYmd))
+            Dim wErr As Com01Def.Com01Err = gcnnMain.ExecuteAdapter(wSQL, wDs, "", New System.Data.SqlClient.SqlParameter() {
+                New System.Data.SqlClient.SqlParameter("@HIN_CD", Trim(PI_HinCd)),
+                New System.Data.SqlClient.SqlParameter("@BNR", CInt(genmHinSyuBnr.Hanbai)),
+                New System.Data.SqlClient.SqlParameter("@YMD", wYmd),
+                New System.Data.SqlClient.SqlParameter("@KAISYA_CD", gstrKaiCd)})
+            If wErr = Com01Def.Com01Err.Inv Then Return 0
+            If wErr <> Com01Def.Com01Err.Ok Then
+                PO_ErrMsg = "最終仕入単価の取得に失敗しました。"
+                Return -255
+            End If
+            PO_LastSirTnk = COM07_RoundDecimal(CDec(wDs.Tables(0).Rows(0)("TANKA_ZEIOFF")), gKetaTANKA_SYOSU_CALC, Com07.Com07_RoundKbn.UpDown, False)
+            Return 0
+        Catch ex As Exception
+            PO_ErrMsg = ex.Message
+            Return -255
+        Finally
+            wDs.Dispose()
+        End Try
     End Function
 
 #End Region

@@ -153,7 +153,7 @@ Partial Public Class FRM_D53_001
                     wHideFld = m_SpdHideFldLst(i_LowLevel)
 
                     'リース終了日
-                    w_LeaseEndYmd = SpdComm.GetCellValue_Date(spd1_Main, w_RowIdx + m_SpdInfo.Fld(7).Dan, m_SpdInfo.Fld(7).Retu)
+                    w_LeaseEndYmd = Replace(SpdComm.GetCellValue_Date(spd1_Main, w_RowIdx + m_SpdInfo.Fld(7).Dan, m_SpdInfo.Fld(7).Retu), "/", "")   'yyyyMMdd (the cell reads as yyyy/MM/dd)
                     ' A row keeps its lease end date only when all of these hold: the date is set,
                     ' the customer's invoice confirmation date is set, the row's date is on or
                     ' before it, LEASE_END_AKA_FL is 0 and KENSYU_MEI_SEQ is not 0. The dates are

@@ -59,7 +59,7 @@ Partial Public Class FRM_D53_001
             'Hdコントロール値を構造体に移し変え
             If ReadHdControlsToStruct(strErrMsg) <> 0 Then Exit Sub
             '在庫チェック NOT(連番,行) AND
-            If (gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari) AndAlso (gunyCHECK_ZAIKO <> FKDef.genmCheck3Type.NoCheck) Then
+            If (gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari) AndAlso (gunyCHECK_ZAIKO <> FKDef.genmCheck3Type.Nasi) Then
                 ' This must run after ReadHdControlsToStruct because it reads the HANBAI_* fields
                 ' of m_KensyuNew. Souko_ZaikoCheck returns only 0 or -255, so any failure exits
                 ' here.
@@ -347,7 +347,7 @@ Partial Public Class FRM_D53_001
                         typBlank.SEIBI_SUMI_SUR = GetCellValue_Decimal(spd1_Main, nDtlCount + .Fld(16).Dan, .Fld(16).Retu)
 
                         'リース満了日
-                        typBlank.LEASE_END_YMD = GetCellValue_Date(spd1_Main, nDtlCount + .Fld(7).Dan, .Fld(7).Retu)
+                        typBlank.LEASE_END_YMD = Replace(GetCellValue_Date(spd1_Main, nDtlCount + .Fld(7).Dan, .Fld(7).Retu), "/", "")   'yyyyMMdd (the cell reads as yyyy/MM/dd)
 
                         ' The grid checkbox is stored as 0 or 1.
                         typBlank.LEASE_END_AKA_FL = If(GetCellValue_Boolean(spd1_Main, nDtlCount + .Fld(9).Dan, .Fld(9).Retu) = False, 0, 1)
@@ -503,21 +503,21 @@ Partial Public Class FRM_D53_001
                         strHinCd = m_KensyuNew.HANBAI_1_HIN_CD
                         curSuryo = m_KensyuNew.HANBAI_1_SUR  '在庫が無くても0で出荷するための考慮(NOT)
                         PO_FocusCtl = txtHanbai1HinCd
-                        If m_TargetHanbai.Hanbai1_ZaikoYouhi = FKCon.enmUmu_Nasi Then Continue For
+                        If m_TargetHanbai.Hanbai1_ZaikoYouhi = genmZaikoYouhi.NotNeed Then Continue For
                         If curSuryo = 0 Then Continue For
                         If strHinCd = "" Then Continue For
                     Case 1
                         strHinCd = m_KensyuNew.HANBAI_2_HIN_CD
                         curSuryo = m_KensyuNew.HANBAI_2_SUR
                         PO_FocusCtl = txtHanbai2HinCd
-                        If m_TargetHanbai.Hanbai1_ZaikoYouhi = FKCon.enmUmu_Nasi Then Continue For
+                        If m_TargetHanbai.Hanbai1_ZaikoYouhi = genmZaikoYouhi.NotNeed Then Continue For
                         If curSuryo = 0 Then Continue For
                         If strHinCd = "" Then Continue For
                     Case 2
                         strHinCd = m_KensyuNew.HANBAI_3_HIN_CD
                         curSuryo = m_KensyuNew.HANBAI_3_SUR
                         PO_FocusCtl = txtHanbai3HinCd
-                        If m_TargetHanbai.Hanbai1_ZaikoYouhi = FKCon.enmUmu_Nasi Then Continue For
+                        If m_TargetHanbai.Hanbai1_ZaikoYouhi = genmZaikoYouhi.NotNeed Then Continue For
                         If curSuryo = 0 Then Continue For
                         If strHinCd = "" Then Continue For
                 End Select

@@ -74,8 +74,8 @@ Partial Public Class FRM_D53_001
     '   起動時　売上直接起動　にて使用
     '-------------------------------------------------------------------------------
     Private m_sKnskInitJigyouCd As String = ""   ' 売上データ直接起動時の検索初期値
-    Public Event AfterBgwKousin(ByRef sender As Object)
-    Public Event AfterBgwKick(ByRef sender As Object)
+    Public Event AfterBgwKousin As AfterBgwKousinEventHandler
+    Public Event AfterBgwKick As AfterBgwKickEventHandler
 
     ''' <summary>
     ''' VB allows RaiseEvent only inside the declaring class, so this wrapper lets other code raise

@@ -121,7 +121,7 @@ Partial Public Class FRM_D53_001
 
                 ' The lot total is read with the same reference date as the item-level check. The
                 ' flags and exclusions are fixed here and do not depend on the screen mode.
-                w_Ret2 = FK11.GetRuikeiSum(PI_SoukoCd, PI_HinCd, PI_Kikaku, m_KjnDate.ZaikoKjnYmd, typRuikei, PO_ErrMsg, "", 0, True, False)
+                w_Ret2 = FK11.GetRuikeiSum_MultJogai(PI_SoukoCd, PI_HinCd, PI_Kikaku, m_KjnDate.ZaikoKjnYmd, typRuikei, PO_ErrMsg, "", "", True, False)
                 ' Any negative result from the lot total ends the check with -255 and keeps the
                 ' callee's message in PO_ErrMsg.
                 If w_Ret2 < C_RET_NOERR Then
@@ -249,7 +249,7 @@ Partial Public Class FRM_D53_001
                 Dim typRuikei As New FK11.gtypFK11RuikeiSum
                 typRuikei.Initialize()
 
-                w_Ret2 = FK11.GetRuikeiSum(PI_SoukoCd, PI_HinCd, PI_Kikaku, m_KjnDate.ZaikoKjnYmd, typRuikei, PO_ErrMsg, "", 0, True, False)
+                w_Ret2 = FK11.GetRuikeiSum_MultJogai(PI_SoukoCd, PI_HinCd, PI_Kikaku, m_KjnDate.ZaikoKjnYmd, typRuikei, PO_ErrMsg, "", "", True, False)
                 If w_Ret2 < C_RET_NOERR Then
                     Exit Try
                 End If
@@ -567,11 +567,11 @@ Partial Public Class FRM_D53_001
                                         "行No[" & CStr(.Bd(wi).KENSYU_MEI_SEQ) & "] 商品CD[" & .Bd(wi).HIN_CD & "]"
                         End If
 
-                        With m_SpdInfo.Fld(eCol.HIN_KANRI_NO)
+                        With m_SpdInfo.Fld(fldId.KIKAKU)
                             ' The error cell is the row's grid position plus the field's row
                             ' offset within the record layout.
                             PO_ErrRow = m_KensyuNew.Bd(wi).nRowPos + .Dan
-                            PO_ErrCol = m_SpdInfo.Fld(eCol.HIN_KANRI_NO).Retu
+                            PO_ErrCol = m_SpdInfo.Fld(fldId.KIKAKU).Retu
                         End With
                         Exit Try
                     End If
@@ -638,9 +638,9 @@ Partial Public Class FRM_D53_001
                                         "行No[" & CStr(.Bd(wi).KENSYU_MEI_SEQ) & "] 商品CD[" & .Bd(wi).HIN_CD & "]" & ControlChars.CrLf & ControlChars.CrLf & _
                                         "返却日＜配達日となるデータに返却引当できません。システム管理者に連絡して下さい。"
 
-                            With m_SpdInfo.Fld(eCol.HIN_KANRI_NO)
+                            With m_SpdInfo.Fld(fldId.KIKAKU)
                                 PO_ErrRow = m_KensyuNew.Bd(wi).nRowPos + .Dan
-                                PO_ErrCol = m_SpdInfo.Fld(eCol.HIN_KANRI_NO).Retu
+                                PO_ErrCol = m_SpdInfo.Fld(fldId.KIKAKU).Retu
                             End With
                         End If
                         '変更日が配達日より前の日付で
@@ -654,9 +654,9 @@ Partial Public Class FRM_D53_001
                                         "行No[" & CStr(.Bd(wi).KENSYU_MEI_SEQ) & "] 商品CD[" & .Bd(wi).HIN_CD & "]" & vbCrLf & _
                                         "エラー対象の受注No[" & w_lstSyukka(wj).JYU_NO & "] 受注の開始日[" & Com06_DayFmt(w_lstSyukka(wj).START_YMD) & "]"
 
-                            With m_SpdInfo.Fld(eCol.KIHON_YMD)
+                            With m_SpdInfo.Fld(fldId.LEASE_END_YMD)
                                 PO_ErrRow = m_KensyuNew.Bd(wi).nRowPos + .Dan
-                                PO_ErrCol = m_SpdInfo.Fld(eCol.KIHON_YMD).Retu
+                                PO_ErrCol = m_SpdInfo.Fld(fldId.LEASE_END_YMD).Retu
                             End With
                             Exit Try
                         End If
@@ -733,9 +733,9 @@ Partial Public Class FRM_D53_001
                                     "今回返却数と返却残への引当数が正しくありません。" & ControlChars.CrLf & _
                                     "システム管理者に連絡して下さい。"
 
-                        With m_SpdInfo.Fld(eCol.HIN_KANRI_NO)
+                        With m_SpdInfo.Fld(fldId.KIKAKU)
                             PO_ErrRow = m_KensyuNew.Bd(wi).nRowPos + .Dan
-                            PO_ErrCol = m_SpdInfo.Fld(eCol.HIN_KANRI_NO).Retu
+                            PO_ErrCol = m_SpdInfo.Fld(fldId.KIKAKU).Retu
                         End With
                         Exit Try
                     End If

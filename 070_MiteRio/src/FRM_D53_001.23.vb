@@ -72,7 +72,7 @@ Partial Public Class FRM_D53_001
             PO_UriBd.SEIBIURI_MEI_SEQ = PI_AddItemBd.SeibiUriMeiSeq
             PO_UriBd.SEIBIURI_LINE_NO = PI_AddItemBd.SeibiUriLineNo
 
-            PO_UriBd.KEIZOKU_FL = CLS_D11_Uri.KeiZokuFl.KeiZokuNS ''初期値は新規非継続
+            PO_UriBd.KEIZOKU_FL = 0 ''初期値は新規非継続（0:新規登録、1:継続）
             ' This cast converts by the underlying enum value, so the members of enmUriBdAddKbn
             ' and genmSeibiFl must keep matching numbers.
             PO_UriBd.SEIBI_FL = CType(PI_UriBdAddKbn, genmSeibiFl)       '作成区分によって変更

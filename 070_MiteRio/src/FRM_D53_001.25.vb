@@ -339,7 +339,7 @@ Exit_Function:
             'Idle処理
             If PI_LstGenbaIdleKikan.Count > 0 Then  '現場待機期間ある？
                 '待機有効フラグが有効の場合は、待機処理を行う
-                If PI_HenkData.D08_Syukka.IDLE_VALID_FL = FKDef.genmIdleValidFl.Ari AndAlso
+                If PI_HenkData.D08_Syukka.IDLE_VALID_FL = FKDef.genmIdleValidKbn.Valid AndAlso
                     isIdleTaisyo AndAlso
                     (PO_UriBd.HIN_SYU_BNR = FKDef.genmHinSyuBnr.Rent_Higime Or PO_UriBd.HIN_SYU_BNR = FKDef.genmHinSyuBnr.Rent_TukigimeHiwariNew Or
                     PO_UriBd.HIN_SYU_BNR = FKDef.genmHinSyuBnr.Rent_TukigimeOnly And Not isNendoMatu) Then

@@ -177,7 +177,7 @@ Partial Public Class FRM_D53_001
             End If
 
             '入力者事業所と入力指定者事業所が異なる場合はエラーとする
-            If FK01.gstrInpYaku <> FKDef.genmYaku.OtherJigyoOK Then
+            If CInt(FK01.gstrInpYaku) <> FKDef.genmYaku.OtherJigyoOK Then
 
                 If FK01.gstrInpJigyou.Trim <> "" Then
                     If m_Tanto.JIGYOU_CD.Trim <> "" Then
@@ -375,7 +375,7 @@ Partial Public Class FRM_D53_001
                         ' data number must keep a nonzero return.
                         If IN_SURYO = 0 Then
                             '整備売上済の明細は、返却数０は許可しない
-                            If FK01.gunyKENSYU_DIRECT_URI = FKDef.genmKyokaKbn.Nashi AndAlso _
+                            If FK01.gunyKENSYU_DIRECT_URI = FKDef.genmKyokaKbn.Nasi AndAlso _
                                 (KENSYU_MEISAI.MESSON_SEIBIURI_DATA_NO > 0 Or KENSYU_MEISAI.ZENSON_SEIBIURI_DATA_NO > 0 Or KENSYU_MEISAI.SEIBI_SEIBIURI_DATA_NO > 0) Then
                                 PO_ErrRow = currentRow + Me.m_SpdInfo.Fld(10).Dan
                                 PO_ErrCol = Me.m_SpdInfo.Fld(10).Retu
@@ -408,7 +408,7 @@ Partial Public Class FRM_D53_001
 
                         'リース止日
                         With .Fld(7)
-                            strSimeYmd = SpdComm.GetCellValue_Date(Me.spd1_Main, currentRow + .Dan, .Retu)
+                            strSimeYmd = Replace(SpdComm.GetCellValue_Date(Me.spd1_Main, currentRow + .Dan, .Retu), "/", "")   'yyyyMMdd (the cell reads as yyyy/MM/dd)
                         End With
 
                         '返却残数

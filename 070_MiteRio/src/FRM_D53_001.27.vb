@@ -64,20 +64,20 @@ Partial Public Class FRM_D53_001
                         cnt += 1
 
                         '>>>V4.26 ADD START
-                        iDataTyp = SpdComm.GetCellValue_Integer(spd1_Main, i + .Fld(SpdCol.DATA_TYP).Dan, .Fld(SpdCol.DATA_TYP).Retu)
+                        iDataTyp = SpdComm.GetCellValue_Integer(spd1_Main, i + .Fld(fldId.SpdHideFldLstIdx).Dan, .Fld(fldId.SpdHideFldLstIdx).Retu)
                         ' DATA_TYP is used directly as an index. A value outside m_SpdHideFldLst
                         ' throws and ends up as the error message in Catch.
                         HideFld = m_SpdHideFldLst(iDataTyp)
 
                         ' Only rows whose ROW_SEL cell is not checked go on, and of those only
                         ' rows with a nonzero ZEINUKI_KIN.
-                        If Not SpdComm.GetCellValue_Boolean(Me.spd1_Main, i + Me.m_SpdInfo.Fld(SpdCol.ROW_SEL).Dan, Me.m_SpdInfo.Fld(SpdCol.ROW_SEL).Retu) Then
+                        If Not SpdComm.GetCellValue_Boolean(Me.spd1_Main, i + Me.m_SpdInfo.Fld(fldId.DelChk).Dan, Me.m_SpdInfo.Fld(fldId.DelChk).Retu) Then
 
                             'Yes
-                            If SpdComm.GetCellValue_Decimal(Me.spd1_Main, i + Me.m_SpdInfo.Fld(SpdCol.ZEINUKI_KIN).Dan, Me.m_SpdInfo.Fld(SpdCol.ZEINUKI_KIN).Retu) <> 0 Then
+                            If SpdComm.GetCellValue_Decimal(Me.spd1_Main, i + Me.m_SpdInfo.Fld(fldId.SUR).Dan, Me.m_SpdInfo.Fld(fldId.SUR).Retu) <> 0 Then
 
 
-                                sLeaseEndYmd = SpdComm.GetCellValue_Date(Me.spd1_Main, i + Me.m_SpdInfo.Fld(SpdCol.LEASE_END_YMD).Dan, Me.m_SpdInfo.Fld(SpdCol.LEASE_END_YMD).Retu)
+                                sLeaseEndYmd = Replace(SpdComm.GetCellValue_Date(Me.spd1_Main, i + Me.m_SpdInfo.Fld(fldId.LEASE_END_YMD).Dan, Me.m_SpdInfo.Fld(fldId.LEASE_END_YMD).Retu), "/", "")   'yyyyMMdd (the cell reads as yyyy/MM/dd)
 
                                 ' Dates are compared as strings, which orders correctly only while
                                 ' both sides share the same fixed-width digit format. blnLeaseSime
@@ -196,7 +196,7 @@ Partial Public Class FRM_D53_001
 
             ' Runs on a BackgroundWorker thread, so nothing here touches the form's controls;
             ' outcomes go back through m_BgKousin to FRM_D53_001_AfterBgwKousin.
-            If gcnnMain.BeginTrans() <> Com01DB.TranStatus.DB_S_NORMAL Then
+            If gcnnMain.BeginTrans() <> Com01Def.Com01Err.Ok Then
                 m_BgKousin.ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Try
             End If

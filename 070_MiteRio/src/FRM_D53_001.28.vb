@@ -25,18 +25,18 @@ Partial Public Class FRM_D53_001
         Dim WK_Err As String = ""
         Try
             Select Case m_BgKousin.Result
-                Case bgKousinResult.OK_Normal, bgKousinResult.OK_Rireki
+                Case bgKousinResult.Ok
                     Select Case m_BgKousin.TaskType
                         Case bgKousinType.DataInsert
                             Call SubChangeMode(MyMode.Add_1)
-                            If m_BgKousin.Result = bgKousinResult.OK_Normal Then
+                            If m_BgKousin.Result = bgKousinResult.Ok Then
                                 m_Target.KENSYU_DATA_NO = 0
                             End If
                             ' When the slip number is typed in by hand, the number is not advanced
                             ' and focus goes back to the number box. Otherwise focus goes to the
                             ' date.
                             If m_Saiban.SAIBANHOU <> FKDef.genmSaibanHou.Nyuryoku Then
-                                If m_BgKousin.Result = bgKousinResult.OK_Normal Then
+                                If m_BgKousin.Result = bgKousinResult.Ok Then
                                     ' The next slip number is the saved one plus 1, e.g. "41"
                                     ' gives "42". CInt throws if KENSYU_NO is not numeric, and the
                                     ' Catch below then shows the message.
@@ -111,7 +111,7 @@ Partial Public Class FRM_D53_001
 
             '20160402 "品質向上の為の仕様変更について　その３"　ID:40088 Start
             If m_bAutoDenpyoBox = True _
-                  AndAlso m_BgKousin.Result = bgKousinResult.OK_Normal Then
+                  AndAlso m_BgKousin.Result = bgKousinResult.Ok Then
                 ' Only after a plain OK_Normal save, not OK_Rireki, and only in Edit_1 or
                 ' Delete_1, this fakes an F4 on the slip number box so the next slip lookup opens
                 ' by itself.

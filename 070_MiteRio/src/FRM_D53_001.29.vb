@@ -47,19 +47,6 @@ Partial Public Class FRM_D53_001
     End Structure
 
     ''' <summary>
-    ''' InitErr is 0, so an unassigned MyMode variable reads as InitErr.
-    ''' </summary>
-    Private Enum MyMode As Integer
-        InitErr = 0
-        Add_1 = 1
-        Edit_1 = 2
-        Delete_1 = 3
-        Add_2 = 4
-        Edit_2 = 5
-        Delete_2 = 6
-    End Enum
-
-    ''' <summary>
     ''' Members after HIN_CD number on by one, so adding or moving a member shifts every later
     ''' value, along with Count_Dsp and Count_All.
     ''' </summary>

@@ -39,7 +39,7 @@ Partial Public Class FRM_D53_001
                     ' found, so a blank or unknown number both open the search screen.
                     If Trim(txtKensyuNo.Text) = "" Then
                         '検索画面を起動する'自動起動
-                        lngRtn = ShowSansyo(Me, typFK03KenSearchEvZY, False, False, FK03Ken.genmFK03KenInitialCond_LogData.OutOfUse, False, False)
+                        lngRtn = FK03Ken.ShowSansyo(Me, typFK03KenSearchEvZY, False, False, FK03Ken.genmFK03KenInitialCond_LogData.OutOfUse, False, False)
                         Call FK01_FncToTopGamen(Me.Handle, "")
 
                         If lngRtn = RtnOK Then
@@ -103,7 +103,7 @@ Partial Public Class FRM_D53_001
                 If Me.txtKensyuNo.ReadOnly = False Then
                     e.Handled = True
                     '検索画面を起動する'プルダウンで起動
-                    lngRtn = ShowSansyo(Me, typFK03KenSearchEvZY, False, False, FK03Ken.genmFK03KenInitialCond_LogData.OutOfUse, False, False)
+                    lngRtn = FK03Ken.ShowSansyo(Me, typFK03KenSearchEvZY, False, False, FK03Ken.genmFK03KenInitialCond_LogData.OutOfUse, False, False)
                     Call FK01_FncToTopGamen(Me.Handle, "")
 
                     If lngRtn = RtnOK Then
@@ -324,7 +324,7 @@ Partial Public Class FRM_D53_001
         ' Needs customer master permission; the master program starts without waiting, and gets
         ' the trimmed code, which may be blank.
         If FK01_Kengen_CanUse(g_nKyokaKbn_TokMst) Then
-            Call KickMstExe_NoWait("得意先登録", "M32", "SeldaFen_M32.exe", txtTokskCd.Text.Trim)
+            Call KickMstExe_NoWait("得意先登録", "M32", "FkHb_M32.exe", txtTokskCd.Text.Trim)
         End If
     End Sub
     ''' <summary>
@@ -343,7 +343,7 @@ Partial Public Class FRM_D53_001
 
                 If FK01_Kengen_CanUse(g_nKyokaKbn_TokMst) Then
                     e.Handled = True
-                    Call KickMstExe_NoWait("得意先登録", "M32", "SeldaFen_M32.exe", txtTokskCd.Text.Trim)
+                    Call KickMstExe_NoWait("得意先登録", "M32", "FkHb_M32.exe", txtTokskCd.Text.Trim)
                 End If
 
             Case Keys.Space, Keys.F4
@@ -508,7 +508,7 @@ ProcEnd:
             Else
                 strParam = txtTokskCd.Text.Trim
             End If
-            Call KickMstExe_NoWait("現場登録", "M33", "SeldaFen_M33.exe", strParam)
+            Call KickMstExe_NoWait("現場登録", "M33", "FkHb_M33.exe", strParam)
         End If
     End Sub
     ''' <summary>
@@ -528,7 +528,7 @@ ProcEnd:
                     Else
                         strParam = txtTokskCd.Text.Trim
                     End If
-                    Call KickMstExe_NoWait("現場登録", "M33", "SeldaFen_M33.exe", strParam)
+                    Call KickMstExe_NoWait("現場登録", "M33", "FkHb_M33.exe", strParam)
                 End If
 
             Case Keys.F4, Keys.Space

@@ -174,10 +174,10 @@ Partial Public Class FRM_D53_001
                 .ColCnt_All = 0
 
                 '表示項目数
-                .FldCnt_Dsp = fldId.JIKO_NO
+                .FldCnt_Dsp = fldId.Count_Dsp
 
                 '全項目数
-                .FldCnt_All = fldId.JIKO_NO + 1
+                .FldCnt_All = fldId.Count_All
 
                 '項目数分の配列を確保
                 ReDim .Fld(.FldCnt_All - 1)
@@ -186,277 +186,47 @@ Partial Public Class FRM_D53_001
                 .BlankCellStyleNm = C_STYLENAME_TEXT
                 .BlankCellValue = ""
 
-                ' Every fldId value from 0 through SYANAI_SEIBI3 must have a branch below. A value
-                ' with no branch hits the Else branch, which stops the setup and returns -255.
-                For i = 0 To fldId.SYANAI_SEIBI3
+                ' Layout of the designer's column headers: column 0 削除, 1 商品ｺｰﾄﾞ/品名 (品名 spans
+                ' columns 1-3 on row 1), 2 管理番号, 3 仕入先略名, 4 受注No/受注行No, 5 リース止日/返却残,
+                ' 6 赤伝対象/今回返却数, 7 備考 (row 1), 8 滅失, 9 全損, 10 整備済数, 11 整備,
+                ' 12-14 社内整備1-3; the hidden index into m_SpdHideFldLst follows in column 15.
+                For i = 0 To fldId.Count_All - 1
                     With .Fld(i)
-                        'Nm:別のメソッドからの参照を容易とするため、
-                        '項目列挙体と同一の値を設定しておく。
-                        .Initialize()
-                        ' i must be a defined fldId member. For an undefined value, Enum.ToString
-                        ' returns the number as text instead of a name.
-                        .Nm = CType(i, FRM_D53_001.fldId).ToString
-
-                        '表示フラグ
-                        .IsDisp = True
-
-                        'スキップフラグ
-                        .IsSkip = False
-
-                        '新規編集可否
-                        .CanEditAsNewRow = False
-
-                        '列、段、スタイル****************************
-
-                        '次データからコピーボタン
-                        If i = fldId.NEXT_COPY Then
-                            .Retu = 0
-                            .Dan = 0
-                            ' The checkbox covers both rows of column 0, so no other field may use
-                            ' Retu 0.
-                            .RowSpan = 2
-                            ' This is the only displayed field marked IsSkip. JIKO_NO below is
-                            ' also skip, but it is not displayed.
-                            .IsSkip = True
-                            .CellStyleNm = C_STYLENAME_CHK
-                            .ValueAsNewRow = False
-
-                            '整理№
-                        ElseIf i = fldId.SEIRI_NO Then
-                            ' SEIRI_NO is the only field here with CanEditAsNewRow set to True.
-                            ' All others keep the False set above.
-                            .Retu = 1
-                            .Dan = 0
-                            .CellStyleNm = C_STYLENAME_TEXT
-                            .ValueAsNewRow = ""
-                            .CanEditAsNewRow = True
-
-                            '依頼日時
-                        ElseIf i = fldId.IRAI_DATE_TIME Then
-                            .Retu = 1
-                            .Dan = 1
-                            ' This field spans columns 1-3 of row 1. That is why KIKAKU (column 2)
-                            ' and HIN (column 3) have nothing beneath them on row 1.
-                            .ColSpan = 3
-                            .CellStyleNm = C_STYLENAME_TEXT
-                            .ValueAsNewRow = ""
-
-                            '規格
-                        ElseIf i = fldId.KIKAKU Then
-                            .Retu = 2
-                            .Dan = 0
-                            .CellStyleNm = C_STYLENAME_TEXT
-                            .ValueAsNewRow = ""
-
-                            '品番
-                        ElseIf i = fldId.HIN Then
-                            .Retu = 3
-                            .Dan = 0
-                            .CellStyleNm = C_STYLENAME_TEXT
-                            .ValueAsNewRow = ""
-
-                            '品名
-                        ElseIf i = fldId.HIN_NM Then
-                            .Retu = 4
-                            .Dan = 0
-                            .CellStyleNm = C_STYLENAME_TEXT_RIGHT
-                            .ValueAsNewRow = ""
-
-                        ElseIf i = fldId.HIN_NM2 Then
-                            ' HIN_NM2 shares column 4 with HIN_NM, on the second row.
-                            .Retu = 4
-                            .Dan = 1
-                            .CellStyleNm = C_STYLENAME_TEXT_RIGHT
-                            .ValueAsNewRow = ""
-
-                            '予備
-                        ElseIf i = fldId.YOBI Then
-                            .Retu = 5
-                            .Dan = 0
-                            .CellStyleNm = C_STYLENAME_YMD
-                            .ValueAsNewRow = ""
-
-                        ElseIf i = fldId.YOBI_SUR Then
-                            .Retu = 5
-                            .Dan = 1
-                            .CellStyleNm = C_STYLENAME_SUR
-                            ' Numeric fields default to a Decimal zero on a new row, and text
-                            ' fields default to an empty string.
-                            .ValueAsNewRow = 0D
-
-                        ElseIf i = fldId.YUDO_KANSEI_KEIKA_CHK Then
-                            .Retu = 6
-                            .Dan = 0
-                            .CellStyleNm = C_STYLENAME_CHK
-                            .ValueAsNewRow = 0D
-
-                        ElseIf i = fldId.YUDO_KANSEI_KEIKA_SUR Then
-                            .Retu = 6
-                            .Dan = 1
-                            .CellStyleNm = C_STYLENAME_SUR
-                            .ValueAsNewRow = 0D
-
-                        ElseIf i = fldId.HAN_NM Then
-                            ' Each Retu/Dan pair is used by only one field. Columns 7 and 10 have
-                            ' a field on row 1 only, so row 0 of those columns stays empty.
-                            .Retu = 7
-                            .Dan = 1
-                            .CellStyleNm = C_STYLENAME_TEXT
-                            .ValueAsNewRow = ""
-
-                            '作成担当者
-                        ElseIf i = fldId.SAKUSEI_TANTO Then
-                            .Retu = 8
-                            .Dan = 0
-                            .CellStyleNm = C_STYLENAME_TEXT_MID
-                            .ValueAsNewRow = ""
-
-                        ElseIf i = fldId.SAKUSEI_TANTO_SUR Then
-                            .Retu = 8
-                            .Dan = 1
-                            .CellStyleNm = C_STYLENAME_SUR
-                            .ValueAsNewRow = 0D
-
-                        ElseIf i = fldId.ZUMEN_KANA_KAKUNIN_TANTO Then
-                            .Retu = 9
-                            .Dan = 0
-                            .CellStyleNm = C_STYLENAME_TEXT_MID
-                            .ValueAsNewRow = ""
-
-                        ElseIf i = fldId.ZUMEN_KANA_KAKUNIN_TANTO_SUR Then
-                            .Retu = 9
-                            .Dan = 1
-                            .CellStyleNm = C_STYLENAME_SUR
-                            .ValueAsNewRow = 0D
-
-                            '梱包数
-                        ElseIf i = fldId.KONPO_SUR Then
-                            .Retu = 10
-                            .Dan = 1
-                            .CellStyleNm = C_STYLENAME_SUR
-                            .ValueAsNewRow = 0D
-
-                        ElseIf i = fldId.GenkanNM Then
-                            .Retu = 11
-                            .Dan = 0
-                            .CellStyleNm = C_STYLENAME_TEXT_MID
-                            .ValueAsNewRow = ""
-
-                        ElseIf i = fldId.HIN_RM Then
-                            .Retu = 11
-                            .Dan = 1
-                            .CellStyleNm = C_STYLENAME_SUR
-                            .ValueAsNewRow = 0D
-
-                        ElseIf i = fldId.KijikiNM Then
-                            .Retu = 12
-                            .Dan = 0
-                            .CellStyleNm = C_STYLENAME_TEXT_MID
-                            .ValueAsNewRow = ""
-
-                        ElseIf i = fldId.SYANAI_SEIBI1 Then
-                            .Retu = 12
-                            .Dan = 1
-                            .CellStyleNm = C_STYLENAME_SUR
-                            .ValueAsNewRow = 0D
-
-                        ElseIf i = fldId.KosyaTracerNM Then
-                            .Retu = 13
-                            .Dan = 0
-                            .CellStyleNm = C_STYLENAME_TEXT_MID
-                            .ValueAsNewRow = ""
-
-                        ElseIf i = fldId.SYANAI_SEIBI2 Then
-                            .Retu = 13
-                            .Dan = 1
-                            .CellStyleNm = C_STYLENAME_SUR
-                            .ValueAsNewRow = 0D
-
-                        ElseIf i = fldId.KansheiNM Then
-                            .Retu = 14
-                            .Dan = 0
-                            .CellStyleNm = C_STYLENAME_TEXT_MID
-                            .ValueAsNewRow = ""
-
-                        ElseIf i = fldId.SYANAI_SEIBI3 Then
-                            .Retu = 14
-                            .Dan = 1
-                            .CellStyleNm = C_STYLENAME_SUR
-                            .ValueAsNewRow = 0D
-
-
-                        Else
-                            ' Exit Try leaves this and all later Fld entries unset, and the method
-                            ' returns -255 with this message.
-                            PO_ErrMsg _
-                            = "スプレッド項目情報の設定ロジックに不具合がありました。" _
-                            & "（→ SetSpdFldInfo）" & vbNewLine _
-                            & "fldId列挙体の定義内容とSetSpdFldInfo関数の内部" _
-                            & "ロジックとの間で不整合が生じています。"
-                            Exit Try
-                        End If
-
-                        ' The display column count is the largest Retu + ColSpan seen so far. For
-                        ' example, IRAI_DATE_TIME gives 1 + 3 = 4. ColCnt_All is kept equal here
-                        ' and only the hidden fields below widen it further.
-                        If .Retu + .ColSpan > m_SpdInfo.ColCnt_Dsp Then
-                            m_SpdInfo.ColCnt_Dsp = .Retu + .ColSpan
-                            m_SpdInfo.ColCnt_All = .Retu + .ColSpan
-                        End If
-
-                    End With
-                Next
-                ' Hidden fields are placed in the columns after the last displayed one. WK_Dan
-                ' starts at -1 so that the first increment puts the first hidden field on row 0.
-                WK_Retu = m_SpdInfo.ColCnt_Dsp
-                WK_Dan = -1
-                ' Only JIKO_NO is hidden. To add hidden fields, widen this range and add a
-                ' matching branch below, or the Else branch aborts the whole setup.
-                For i = fldId.JIKO_NO To fldId.JIKO_NO
-                    WK_Dan = WK_Dan + 1
-                    ' Only rows 0 and 1 exist (DanSuu = 2). A third hidden field wraps to row 0 of
-                    ' the next column, so hidden fields fill two per column.
-                    If WK_Dan > 1 Then
-                        WK_Dan = 0
-                        WK_Retu = WK_Retu + 1
-                    End If
-                    With .Fld(i)
-                        'Nm:別のメソッドからの参照を容易とするため、
-                        '項目列挙体と同一の値を設定しておく。
                         .Initialize()
                         .Nm = CType(i, FRM_D53_001.fldId).ToString
-                        .Retu = WK_Retu
-                        ' The position comes from the wrapping cursor above, not from a fixed
-                        ' value per field.
-                        .Dan = WK_Dan
-                        '表示フラグ
-                        .IsDisp = False
-
-                        'スキップフラグ
+                        .IsDisp = (i < fldId.Count_Dsp)
                         .IsSkip = True
-
-                        '新規編集可否
                         .CanEditAsNewRow = False
+                        .CellStyleNm = C_STYLENAME_TEXT
+                        .ValueAsNewRow = ""
+                        Select Case i
+                            Case fldId.DelChk : .Retu = 0 : .Dan = 0 : .RowSpan = 2 : .CellStyleNm = C_STYLENAME_CHK : .ValueAsNewRow = False : .IsSkip = False
+                            Case fldId.HIN_CD : .Retu = 1 : .Dan = 0
+                            Case fldId.HIN_NM1 : .Retu = 1 : .Dan = 1 : .ColSpan = 3
+                            Case fldId.KIKAKU : .Retu = 2 : .Dan = 0
+                            Case fldId.SIRSK_RM : .Retu = 3 : .Dan = 0
+                            Case fldId.JYU_NO : .Retu = 4 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT_RIGHT
+                            Case fldId.LINE_NO : .Retu = 4 : .Dan = 1 : .CellStyleNm = C_STYLENAME_TEXT_RIGHT
+                            Case fldId.LEASE_END_YMD : .Retu = 5 : .Dan = 0 : .CellStyleNm = C_STYLENAME_YMD : .IsSkip = False
+                            Case fldId.HenkZanSur : .Retu = 5 : .Dan = 1 : .CellStyleNm = C_STYLENAME_SUR : .ValueAsNewRow = 0D
+                            Case fldId.LEASE_END_AKA_FL : .Retu = 6 : .Dan = 0 : .CellStyleNm = C_STYLENAME_CHK : .ValueAsNewRow = False : .IsSkip = False
+                            Case fldId.SUR : .Retu = 6 : .Dan = 1 : .CellStyleNm = C_STYLENAME_SUR : .ValueAsNewRow = 0D : .IsSkip = False
+                            Case fldId.BIKOU : .Retu = 7 : .Dan = 1 : .IsSkip = False
+                            Case fldId.MESSON_Btn : .Retu = 8 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT_RIGHT
+                            Case fldId.MESSON_SUR : .Retu = 8 : .Dan = 1 : .CellStyleNm = C_STYLENAME_SUR : .ValueAsNewRow = 0D
+                            Case fldId.ZENSON_Btn : .Retu = 9 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT_RIGHT
+                            Case fldId.ZENSON_SUR : .Retu = 9 : .Dan = 1 : .CellStyleNm = C_STYLENAME_SUR : .ValueAsNewRow = 0D
+                            Case fldId.SEIBI_SUMI_SUR : .Retu = 10 : .Dan = 0 : .RowSpan = 2 : .CellStyleNm = C_STYLENAME_SUR : .ValueAsNewRow = 0D : .IsSkip = False
+                            Case fldId.SEIBI_Btn, fldId.SYANAI_SEIBI_1_Btn, fldId.SYANAI_SEIBI_2_Btn, fldId.SYANAI_SEIBI_3_Btn
+                                .Retu = 11 + (i - fldId.SEIBI_Btn) \ 2 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT_MID
+                            Case fldId.SEIBI_SUR, fldId.SYANAI_SEIBI_1_SUR, fldId.SYANAI_SEIBI_2_SUR, fldId.SYANAI_SEIBI_3_SUR
+                                .Retu = 11 + (i - fldId.SEIBI_SUR) \ 2 : .Dan = 1 : .CellStyleNm = C_STYLENAME_SUR : .ValueAsNewRow = 0D
+                                .IsSkip = (i = fldId.SEIBI_SUR)
+                            Case fldId.SpdHideFldLstIdx : .Retu = 15 : .Dan = 0 : .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = 0
+                        End Select
 
-                        '事故NO
-                        If i = fldId.JIKO_NO Then
-                            .CellStyleNm = C_STYLENAME_INTEGER
-                            .ValueAsNewRow = 0
-                        Else
-                            PO_ErrMsg _
-                                = "スプレッド項目情報の設定ロジックに不具合がありました。" _
-                                & "（→ SetSpdFldInfo）" & vbNewLine _
-                                & "fldId列挙体の定義内容とSetSpdFldInfo関数の内部" _
-                                & "ロジックとの間で不整合が生じています。"
-                            Exit Try
-                        End If
-
-                        ' The hidden column is counted by index + 1. For example, with ColCnt_Dsp
-                        ' = 15, JIKO_NO lands at column 15 row 0 and ColCnt_All becomes 16.
-                        If .Retu + 1 > m_SpdInfo.ColCnt_All Then
-                            m_SpdInfo.ColCnt_All = .Retu + 1
-                        End If
-
+                        If .Retu + .ColSpan > m_SpdInfo.ColCnt_All Then m_SpdInfo.ColCnt_All = .Retu + .ColSpan
+                        If .IsDisp AndAlso .Retu + .ColSpan > m_SpdInfo.ColCnt_Dsp Then m_SpdInfo.ColCnt_Dsp = .Retu + .ColSpan
                     End With
                 Next
 
@@ -549,24 +319,24 @@ Partial Public Class FRM_D53_001
                                        ).Value = FK01.gstrKIKAKU_TITLE
 
                 ' The row index is fixed at 0, not the field's Dan (1). The title goes in the top
-                ' header row of HIN_RM's column, the same header cell that sits over the Dan 0
+                ' header row of SEIBI_Btn's column, the same header cell that sits over the Dan 0
                 ' field in that column. The three SYANAI_SEIBI titles below follow the same rule.
                 Me.spd1_Main.ColumnHeader.Cells(0,
-                                            .Fld(fldId.HIN_RM).Retu _
+                                            .Fld(fldId.SEIBI_Btn).Retu _
                                        ).Value = g_Seibi1Hin.HIN_RM
 
                 '社内整備1
                 Me.spd1_Main.ColumnHeader.Cells(0,
-                                            .Fld(fldId.SYANAI_SEIBI1).Retu _
+                                            .Fld(fldId.SYANAI_SEIBI_1_Btn).Retu _
                                        ).Value = FK01.gstrSYANAI_SEIBI1_TITLE
 
                 '社内整備2
                 Me.spd1_Main.ColumnHeader.Cells(0,
-                                            .Fld(fldId.SYANAI_SEIBI2).Retu _
+                                            .Fld(fldId.SYANAI_SEIBI_2_Btn).Retu _
                                        ).Value = FK01.gstrSYANAI_SEIBI2_TITLE
                 '社内整備3
                 Me.spd1_Main.ColumnHeader.Cells(0,
-                                            .Fld(fldId.SYANAI_SEIBI3).Retu _
+                                            .Fld(fldId.SYANAI_SEIBI_3_Btn).Retu _
                                        ).Value = FK01.gstrSYANAI_SEIBI3_TITLE
 
                 ' This is reached only if all five header assignments complete without an

@@ -15,21 +15,21 @@ Partial Public Class FRM_D53_001
     Friend WithEvents Label13 As System.Windows.Forms.Label
     Friend WithEvents Label12 As System.Windows.Forms.Label
     Friend WithEvents Label11 As System.Windows.Forms.Label
-    Friend WithEvents txtHanbai3SirskRm As CTL_FJH_Grape.Ctl_GcColorText
-    Friend WithEvents txtHanbai2SirskRm As CTL_FJH_Grape.Ctl_GcColorText
-    Friend WithEvents txtHanbai1SirskRm As CTL_FJH_Grape.Ctl_GcColorText
-    Friend WithEvents txtHanbai3SirskCd As CTL_FJH_Grape.Ctl_GcColorText
+    Friend WithEvents txtHanbai3SirskRm As Ctl_GcColorText
+    Friend WithEvents txtHanbai2SirskRm As Ctl_GcColorText
+    Friend WithEvents txtHanbai1SirskRm As Ctl_GcColorText
+    Friend WithEvents txtHanbai3SirskCd As Ctl_GcColorText
     Friend WithEvents DropDownButton27 As GrapeCity.Win.Editors.DropDownButton
-    Friend WithEvents txtHanbai2SirskCd As CTL_FJH_Grape.Ctl_GcColorText
+    Friend WithEvents txtHanbai2SirskCd As Ctl_GcColorText
     Friend WithEvents DropDownButton26 As GrapeCity.Win.Editors.DropDownButton
-    Friend WithEvents txtHanbai1SirskCd As CTL_FJH_Grape.Ctl_GcColorText
+    Friend WithEvents txtHanbai1SirskCd As Ctl_GcColorText
     Friend WithEvents DropDownButton25 As GrapeCity.Win.Editors.DropDownButton
     Friend WithEvents btnEditor As System.Windows.Forms.Button
-    Friend WithEvents txtEditorYmd As CTL_FJH_Grape.Ctl_GcColorDate
+    Friend WithEvents txtEditorYmd As Ctl_GcColorDate
     Friend WithEvents btnEditor_Seibi As System.Windows.Forms.Button
     Friend WithEvents lblSeqKakuteiYmd As System.Windows.Forms.Label
     Friend WithEvents pnlKensyuYmd As System.Windows.Forms.Panel
-    Friend WithEvents chkKensyuKakutei As CTL_FJH_Grape.Ctl_ColorCheck
+    Friend WithEvents chkKensyuKakutei As Ctl_ColorCheck
 
 #Region "定数定義"
     Private Const C_GAMEN_NAME As String = "検収入力"

@@ -383,7 +383,7 @@ Public Class FRM_D53_003
 
             If w_txtPtr.ReadOnly = True Then Exit Sub
 
-            Dim w_JyuDataList As New List(Of FK03Jyu.gtypFK03Jyu)
+            Dim w_JyuDataList As New List(Of OrderLookup.OrderRecord)
 
             Select Case e.KeyCode
 
@@ -391,11 +391,11 @@ Public Class FRM_D53_003
 
                     e.Handled = True
 
-                    FK03Jyu.EndSansyo()
+                    OrderLookup.EndSansyo()
 
-                    ' The lookup is limited to the TOKSK_CD and GENBA_CD of the current condition.
+                    ' The shared order lookup (FK03Jyu is OrderLookup) has no TOKSK_CD / GENBA_CD limit.
                     ' On any result other than C_NORMAL the box is left unchanged.
-                    If FK03Jyu.ShowSansyo_Kensyu(Me, w_JyuDataList, MDL_D53_001.m_JokenHenkZan.TOKSK_CD, MDL_D53_001.m_JokenHenkZan.GENBA_CD) <> FKCom.C_NORMAL Then
+                    If OrderLookup.ShowSansyo(Me, w_JyuDataList) <> FKCom.C_NORMAL Then
 
                     Else
 

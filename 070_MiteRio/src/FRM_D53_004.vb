@@ -534,7 +534,7 @@ Public Class FRM_D53_004
                         Select Case Me.m_SeibiInfo.SeibiFl
                             Case FKDef.genmSeibiFl.Seibi
                                 tmp_HinsyuBnr = FKDef.genmHinSyuBnr.Seibi
-                            Case FKDef.genmSeibiFl.Hanbai, FKDef.genmSeibiFl.Bihin, FKDef.genmSeibiFl.Tbkn
+                            Case FKDef.genmSeibiFl.Hanbai
                                 tmp_HinsyuBnr = FKDef.genmHinSyuBnr.Hanbai
                             Case FKDef.genmSeibiFl.Messon
                                 tmp_HinsyuBnr = FKDef.genmHinSyuBnr.Messon
@@ -571,7 +571,7 @@ Public Class FRM_D53_004
                     Select Case Me.m_SeibiInfo.SeibiFl
                         Case FKDef.genmSeibiFl.Seibi
                             Fk18UriInfo.HIN_SYU_CD = "041"
-                        Case FKDef.genmSeibiFl.Hanbai, FKDef.genmSeibiFl.Bihin, FKDef.genmSeibiFl.Tbkn
+                        Case FKDef.genmSeibiFl.Hanbai
                             Fk18UriInfo.HIN_SYU_CD = "001"
                         Case FKDef.genmSeibiFl.Messon
                             Fk18UriInfo.HIN_SYU_CD = "051"

@@ -188,7 +188,7 @@ Public Module MDL_D53_001
             sbSql.AppendLine(" D08.HIN_CD, D08.HIN_NM1, D08.KIKAKU, D08.SIRSK_CD ")
             sbSql.AppendLine(" ) AS A ")
             sbSql.AppendLine(" LEFT JOIN M42_SIRSK AS M42 ON ")
-            sbSql.AppendLine(" M42.SIHSK_CD = A.SIRSK_CD AND ")
+            sbSql.AppendLine(" M42.SIRSK_CD = A.SIRSK_CD AND ")
             sbSql.AppendLine(" M42.KAISYA_CD = '" & EscapeSql(gstrKaiCd) & "' ")
             sbSql.AppendLine(" LEFT JOIN M52_HIN AS M52 ON ")
             sbSql.AppendLine(" M52.HIN_CD = A.HIN_CD AND ")
@@ -329,7 +329,7 @@ Public Module MDL_D53_001
             sbSql.AppendLine(" JB.GYO_SYU_FL = " & 0 & " AND ")
             sbSql.AppendLine(" JB.KAISYA_CD = '" & EscapeSql(gstrKaiCd) & "' ")
             sbSql.AppendLine(" LEFT JOIN M42_SIRSK AS M42 ON ")
-            sbSql.AppendLine(" M42.SIHSK_CD = JB.SIRSK_CD AND ")
+            sbSql.AppendLine(" M42.SIRSK_CD = JB.SIRSK_CD AND ")
             sbSql.AppendLine(" M42.KAISYA_CD = '" & EscapeSql(gstrKaiCd) & "' ")
             sbSql.AppendLine(" LEFT JOIN M52_HIN AS M52 ON ")
             sbSql.AppendLine(" M52.HIN_CD = JB.HIN_CD AND ")
@@ -551,6 +551,7 @@ Public Module MDL_D53_001
 
         Public JDATA_NO As Integer          '受注伝票№
         Public JMEI_SEQ As Integer          '受注明細№
+        Public JU_LINE_NO As Integer        '受注行No（除外の判定では読むだけ）
 
         '******************************************************************************
         '*　機能　　　　　　: 除外データ　初期化

@@ -303,7 +303,7 @@ Module MDL_DL15_001
                     Catch ex As Exception
                     End Try
 
-                    Dim frm As New FRM_COM01_Preview(m_nowDocNm, gstrMyTmpDirNm & "\" & m_nowDocNm, strZenkaiPrinter(ii), True)
+                    Dim frm As New FRM_COM01_Preview(m_nowDocNm, gstrMyTmpDirNm & "\" & m_nowDocNm, strZenkaiPrinter(ii))
 
                     '作ったドキュメントをプレビューにセット
                     frm.SetDocument(m_XlsxReport1.GetDocument(m_nowDocNm))
@@ -495,8 +495,8 @@ Module MDL_DL15_001
             ' These conditions sit in the WHERE clause on LEFT JOINed tables. A slip whose
             ' customer has no M32_TOKSK row, or a line whose item is missing from M52_HIN, is
             ' dropped, because a comparison with NULL is never true.
-            m_JokenSql.AppendLine(" TK.KENSYU_PRN_FL <> " & FKDef.genmKensyuPrn_FL.Human & " AND ")
-            m_JokenSql.AppendLine(" HN.NOUHIN_PRIN_FL = " & FKDef.genmNhinTyp.Print & " AND ")
+            m_JokenSql.AppendLine(" TK.KENSYU_PRN_FL <> " & FKDef.genmKensyuPrnFl.Nasi & " AND ")
+            m_JokenSql.AppendLine(" HN.NOUHIN_PRIN_FL = " & FKDef.genmNhnPrnFl.Common & " AND ")
             '
             '速報の場合条件は速報データNoだけ
             '
@@ -707,7 +707,7 @@ Module MDL_DL15_001
             Next
             SQL.AppendLine(" (H.KENSYU_DATA_NO IN (" & strDenNos & ")) AND  ")
 
-            SQL.AppendLine(" HN.NOUHIN_PRIN_FL = " & FKDef.genmNhinTyp.Print & " AND ")
+            SQL.AppendLine(" HN.NOUHIN_PRIN_FL = " & FKDef.genmNhnPrnFl.Common & " AND ")
             SQL.AppendLine(" H.KAISYA_CD = '" & gstrKaiCd & "' ")
 
             SQL.AppendLine(" ORDER BY ")
@@ -786,7 +786,7 @@ Module MDL_DL15_001
 
             SQL.AppendLine(" IsNull(JB.HOSYO_NISSU, 0) AS HOSYO_NISSU, ")
             SQL.AppendLine(" IsNull(HNS.HIN_SYU_RM, '') AS HIN_SYU_RM, ")
-            SQL.AppendLine(" IsNull(HNS.HIN_SYU_BNR, " & FKDef.genmHinSyu.Hoka & ") AS HIN_SYU_BNR, ")
+            SQL.AppendLine(" IsNull(HNS.HIN_SYU_BNR, " & FKDef.genmHinSyuBnr.Hanbai & ") AS HIN_SYU_BNR, ")
 
             ' Sales lines without a matching inspection header get KENSYU_DATA_NO 0, so
             ' PrintDenpyo never selects them.
@@ -851,8 +851,8 @@ Module MDL_DL15_001
 
 
             ' A line with no kind master counts as Hoka. Only kinds at or above Tudo are kept.
-            SQL.AppendLine(" IsNull(HNS.HIN_SYU_BNR, " & FKDef.genmHinSyu.Hoka & ") >= " & FKDef.genmHinSyu.Tudo & " AND  ")
-            SQL.AppendLine(" HN.NOUHIN_PRIN_FL = " & FKDef.genmNhinTyp.Print & " AND ")
+            SQL.AppendLine(" IsNull(HNS.HIN_SYU_BNR, " & FKDef.genmHinSyuBnr.Hanbai & ") >= " & FKDef.genmHinSyuBnr.Rent_Ikkatu & " AND  ")
+            SQL.AppendLine(" HN.NOUHIN_PRIN_FL = " & FKDef.genmNhnPrnFl.Common & " AND ")
             SQL.AppendLine(" H.KAISYA_CD = '" & gstrKaiCd & "' ")
 
 
@@ -1025,7 +1025,7 @@ Module MDL_DL15_001
             ' HIN_SYU_BNR is always 0 here. The sales line's own kind is in HIN_SYU_BNR_uri.
             SQL.AppendLine("0 AS HIN_SYU_BNR, ")
             SQL.AppendLine(" IsNull(HNS_uri.HIN_SYU_RM, '') AS HIN_SYU_RM_uri, ")
-            SQL.AppendLine(" IsNull(HNS_uri.HIN_SYU_BNR, " & FKDef.genmHinSyu.Hoka & ") AS HIN_SYU_BNR_uri, ")
+            SQL.AppendLine(" IsNull(HNS_uri.HIN_SYU_BNR, " & FKDef.genmHinSyuBnr.Hanbai & ") AS HIN_SYU_BNR_uri, ")
 
             SQL.AppendLine(" IsNull(TN.TAN_NM, '') AS TAN_NM, ")
             SQL.AppendLine(" CO.KAISYA_NM AS KAISYA_NM, ")
@@ -1071,7 +1071,7 @@ Module MDL_DL15_001
 
             SQL.AppendLine("WHERE ")
             SQL.AppendLine(" UH.JDATA_NO = 0 AND ") 'その売上データの親は、請求データになっていない場合 
-            SQL.AppendLine(" HN_uri.NOUHIN_PRIN_FL = " & FKDef.genmNhinTyp.Print & " AND ")
+            SQL.AppendLine(" HN_uri.NOUHIN_PRIN_FL = " & FKDef.genmNhnPrnFl.Common & " AND ")
 
             Dim strDenNos As String = ""
             For ii As Integer = 0 To m_dtPrintOn.Rows.Count - 1
@@ -1145,7 +1145,7 @@ Module MDL_DL15_001
             SQL.AppendLine(" WHERE ")
             ' Returns only the base-fee lines of one sales slip, replacing the previous Kihon
             ' table.
-            SQL.AppendLine("UB.GYO_SYU_FL = " & FKDef.genmHinSyu.sKihon & " AND ")
+            SQL.AppendLine("UB.GYO_SYU_FL = " & FKDef.genmGyoSyuFl.KihonLine & " AND ")
             SQL.AppendLine("UB.DATA_NO = " & PI_UriDataNo & " AND ")
             SQL.AppendLine("UB.KAISYA_CD = '" & gstrKaiCd & "' ")
 
@@ -1503,8 +1503,8 @@ Module MDL_DL15_001
 
                         ' Rows of kind shoukisyori or kanryousyori print only the period, plus the
                         ' HIN_SYU_RM text in the amount cell. They add nothing to any total.
-                        If CInt(dr.Item("HIN_SYU_BNR")) = FKDef.genmHinSyu.shoukisyori OrElse _
-                            CInt(dr.Item("HIN_SYU_BNR")) = FKDef.genmHinSyu.kanryousyori Then
+                        If CInt(dr.Item("HIN_SYU_BNR")) = FKDef.genmHinSyuBnr.SystemUse OrElse _
+                            CInt(dr.Item("HIN_SYU_BNR")) = FKDef.genmHinSyuBnr.SystemUse_Jokyaku Then
                             .Cell("**請求期間", 0, cy).Value = ToYMDFormat(CStr(dr.Item("KIKAN_FROM")), FORMAT_DATE_TYPE.DOT_MD) & "～" & ToYMDFormat(CStr(dr.Item("KIKAN_TO")), FORMAT_DATE_TYPE.DOT_MD)
                             .Cell("**金額", 0, cy).Value = dr.Item("HIN_SYU_RM")
                         Else
@@ -1740,7 +1740,7 @@ Module MDL_DL15_001
                     ' TAX_PROC_FL exists only in the Tudo result, and this branch runs only for
                     ' Tudo slips. The tax-total cell is filled only for Soto, while the grand
                     ' total always adds totalZei.
-                    If CInt(drsNyuko(0).Item("TAX_PROC_FL")) = genmShohiZeiTensyu.Soto Then
+                    If CInt(drsNyuko(0).Item("TAX_PROC_FL")) = FKDef.genmTaxProcFl.DenSoto Then
                         .Cell("**消費税合計").Attr.Format = "#,##0"
                         .Cell("**消費税合計").Value = totalZei
                     End If
@@ -1847,8 +1847,8 @@ Module MDL_DL15_001
 
                 .Cell("**請求期間", 0, PI_cy).Value = ToYMDFormat(CStr(PI_dr.Item("KIKAN_FROM")), FORMAT_DATE_TYPE.DOT_MD) & "～" & ToYMDFormat(CStr(PI_dr.Item("KIKAN_TO")), FORMAT_DATE_TYPE.DOT_MD)
 
-                If CInt(PI_dr.Item("HIN_SYU_BNR")) <> FKDef.genmHinSyu.shoukisyori AndAlso _
-                    CInt(PI_dr.Item("HIN_SYU_BNR")) <> FKDef.genmHinSyu.kanryousyori Then
+                If CInt(PI_dr.Item("HIN_SYU_BNR")) <> FKDef.genmHinSyuBnr.SystemUse AndAlso _
+                    CInt(PI_dr.Item("HIN_SYU_BNR")) <> FKDef.genmHinSyuBnr.SystemUse_Jokyaku Then
 
                     .Cell("**保証日数", 0, PI_cy).Value = CStr(PI_dr.Item("HOSYO_NISSU"))
                     .Cell("**請求日数", 0, PI_cy).Value = CStr(PI_dr.Item("NISSU"))
@@ -2063,7 +2063,7 @@ Module MDL_DL15_001
                 Dim buf As String = ""
                 ' A Messon kind shows its bracketed kind label. Other kinds show the inspection
                 ' item's name, preferring the customer-specific name.
-                If CInt(PI_dr.Item("HIN_SYU_BNR_uri")) = FKDef.genmHinSyu.Messon Then
+                If CInt(PI_dr.Item("HIN_SYU_BNR_uri")) = FKDef.genmHinSyuBnr.Messon Then
                     buf = "[" & CStr(PI_dr.Item("HIN_SYU_RM_uri")).Trim & "]"
                 Else
                     If CStr(PI_dr.Item("OUTHIN_NM1")).Trim = "" Then

@@ -160,7 +160,7 @@ Partial Public Class CLS_D11_Uri
 
                         ' The first row of each MEI_SEQ group must be a normal line. Any other
                         ' flag aborts the read, and the return stays -255.
-                        If CInt(dr.Item("GYO_SYU_FL")) <> FKDef.genmGyoSyuFl.KihonLine Then
+                        If CInt(dr.Item("GYO_SYU_FL")) <> FKDef.genmGyoSyuFl.NrmLine Then
                             '「0：通常行」じゃない場合はエラー
                             PO_ErrMsg = "システムエラーです。" & vbCrLf & vbCrLf & _
                                         "行種類フラグが「0：通常行」のレコードがありません。" & vbCrLf & _
@@ -336,7 +336,7 @@ Partial Public Class CLS_D11_Uri
                         'MEI_SEQ変わった（レコードの先頭が通常行でない場合はエラー）
                         nowMeiSEQ = CInt(dr.Item("MEI_SEQ"))
 
-                        If CInt(dr.Item("GYO_SYU_FL")) <> FKDef.genmGyoSyuFl.KihonLine Then
+                        If CInt(dr.Item("GYO_SYU_FL")) <> FKDef.genmGyoSyuFl.NrmLine Then
                             '「0：通常行」じゃない場合はエラー
                             PO_ErrMsg = "システムエラーです。" & vbCrLf & vbCrLf & _
                                         "行種類フラグが「0：通常行」のレコードがありません。" & vbCrLf & _

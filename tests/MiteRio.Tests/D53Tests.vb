@@ -1,0 +1,161 @@
+Imports Xunit
+
+''' <summary>
+''' D53 検収入力: 返却残品の検索(FRM_D53_003 が MDL_D53_001 で作る SQL)、検収伝票の登録・読込・変更・削除
+''' (画面の更新処理と同じく CLS_D53_Kensyu を呼ぶ)
+''' </summary>
+Public Class D53Tests
+    Implements IDisposable
+
+    Private Const C_TOK As String = "TD53TOK"
+    Private Const C_GEN As String = "TD53GEN"
+    Private ReadOnly m_C03 As New Dictionary(Of String, Integer())   '採番(検収 E・返却 8)の現在値: Dispose で戻す
+    Private ReadOnly m_Ymd As String = Format(Now, "yyyyMMdd")
+
+    Public Sub New()
+        ProgramRunner.InitFK01()
+        Cleanup()
+        Dim ds As DataSet = Nothing
+        FK01.gcnnMain.ExecuteAdapter("SELECT DEN_BNR_CD, DATA_NO, EIQ_NO FROM C03_SAIBANOYA WHERE KAISYA_CD = '0001' AND DEN_BNR_CD IN ('E', '8')", ds, "")
+        For Each r As DataRow In ds.Tables(0).Rows
+            m_C03(CStr(r("DEN_BNR_CD")).Trim) = {CInt(r("DATA_NO")), CInt(r("EIQ_NO"))}
+        Next
+        FK01.gcnnMain.RunSql("INSERT INTO M62_HIN_SYU (KAISYA_CD, HIN_SYU_CD, HIN_SYU_NM, HIN_SYU_RM, HIN_SYU_BNR) VALUES ('0001', 'T53', N'テストレンタル', N'テストレンタル', 111)")
+        FK01.gcnnMain.RunSql("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM) VALUES ('0001', '" & C_TOK & "', N'テスト得意先', N'テスト得意先')")
+        FK01.gcnnMain.RunSql("INSERT INTO M33_GENBA (KAISYA_CD, TOKSK_CD, GENBA_CD, GENBA_NM1, GENBA_RM) VALUES ('0001', '" & C_TOK & "', '" & C_GEN & "', N'テスト現場', N'テスト現場')")
+        FK01.gcnnMain.RunSql("INSERT INTO M50_SOUKO (KAISYA_CD, SOUKO_CD, SOUKO_NM, SOUKO_RM) VALUES ('0001', 'TD53', N'テスト倉庫', N'テスト倉庫')")
+        FK01.gcnnMain.RunSql("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_SYU_CD) VALUES ('0001', 'TD53HINA', N'テスト品A', 'T53'), ('0001', 'TD53HINB', N'テスト品B', 'T53')")
+        '出荷(貸出)データ: 品A 10 出荷 3 返却済、品B 5 出荷
+        FK01.gcnnMain.RunSql("INSERT INTO D08_SYUKKA (KAISYA_CD, SYUKKA_DATA_NO, SYUKKA_SUR, HEN_SUMI_SUR, START_YMD, TOKSK_CD, GENBA_CD, SOUKO_CD, HIN_CD, HIN_NM1, HIN_SYU_CD) VALUES " &
+                             "('0001', 997301, 10, 3, '20200101', '" & C_TOK & "', '" & C_GEN & "', 'TD53', 'TD53HINA', N'テスト品A', 'T53'), " &
+                             "('0001', 997302, 5, 0, '20200101', '" & C_TOK & "', '" & C_GEN & "', 'TD53', 'TD53HINB', N'テスト品B', 'T53')")
+    End Sub
+
+    Private Sub Cleanup()
+        FK01.gcnnMain.RunSql("DELETE FROM D13_HENKYAK WHERE KAISYA_CD = '0001' AND SYUKKA_DATA_NO IN (997301, 997302)")
+        FK01.gcnnMain.RunSql("DELETE FROM D54_KENSYU_BD WHERE KAISYA_CD = '0001' AND KENSYU_DATA_NO IN (SELECT KENSYU_DATA_NO FROM D53_KENSYU_HD WHERE KAISYA_CD = '0001' AND TOKSK_CD = '" & C_TOK & "')")
+        FK01.gcnnMain.RunSql("DELETE FROM D53_KENSYU_HD WHERE KAISYA_CD = '0001' AND TOKSK_CD = '" & C_TOK & "'")
+        FK01.gcnnMain.RunSql("DELETE FROM R31_SOUKO_HIN WHERE KAISYA_CD = '0001' AND SOUKO_CD = 'TD53'")
+        FK01.gcnnMain.RunSql("DELETE FROM D08_SYUKKA WHERE KAISYA_CD = '0001' AND TOKSK_CD = '" & C_TOK & "'")
+        FK01.gcnnMain.RunSql("UPDATE C15_UNYO SET UNYO_VAL = '' WHERE KAISYA_CD = '0001' AND PG_ID = '' AND TAN_CD = '' AND UNYO_KEY = 'SEIBI_HIN_CD'")
+        FK01.gcnnMain.RunSql("DELETE FROM M52_HIN WHERE KAISYA_CD = '0001' AND HIN_CD IN ('TD53HINA', 'TD53HINB', 'TD53SEIBI')")
+        FK01.gcnnMain.RunSql("DELETE FROM M50_SOUKO WHERE KAISYA_CD = '0001' AND SOUKO_CD = 'TD53'")
+        FK01.gcnnMain.RunSql("DELETE FROM M33_GENBA WHERE KAISYA_CD = '0001' AND TOKSK_CD = '" & C_TOK & "'")
+        FK01.gcnnMain.RunSql("DELETE FROM M32_TOKSK WHERE KAISYA_CD = '0001' AND TOKSK_CD = '" & C_TOK & "'")
+        FK01.gcnnMain.RunSql("DELETE FROM M62_HIN_SYU WHERE KAISYA_CD = '0001' AND HIN_SYU_CD = 'T53'")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Cleanup()
+        For Each kv As KeyValuePair(Of String, Integer()) In m_C03
+            FK01.gcnnMain.RunSql("UPDATE C03_SAIBANOYA SET DATA_NO = " & kv.Value(0) & ", EIQ_NO = " & kv.Value(1) & " WHERE KAISYA_CD = '0001' AND DEN_BNR_CD = '" & kv.Key & "'")
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub Return_remaining_search_lists_the_items_still_out()
+        '返却残品検索画面(FRM_D53_003.SearchData)と同じく条件を置き、SQL を作って読む
+        MDL_D53_001.m_JokenHenkZan.Initialize()
+        MDL_D53_001.m_JokenHenkZan.TOKSK_CD = C_TOK
+        MDL_D53_001.m_JokenHenkZan.GENBA_CD = C_GEN
+        MDL_D53_001.m_JokenHenkZan.KijunYmd = m_Ymd
+        Dim sql As String = "", msg As String = ""
+        Assert.Equal(0, MDL_D53_001.MakeSqlRead_HenkZanHin(sql, msg))
+        Dim ds As DataSet = Nothing
+        Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.ExecuteAdapter(sql, ds, ""))
+        Assert.Equal(2, ds.Tables(0).Rows.Count)
+        Dim hin As New MDL_D53_001.gtypHenkZanHin
+        MDL_D53_001.SetToStruct(ds.Tables(0).Rows(0), hin)
+        Assert.Equal("TD53HINA", hin.HIN_CD)
+        Assert.Equal(7D, hin.HenkZanSur)
+        MDL_D53_001.SetToStruct(ds.Tables(0).Rows(1), hin)
+        Assert.Equal(5D, hin.HenkZanSur)
+    End Sub
+
+    ''' <summary>画面の更新処理(bgwKousin_DoWork)と同じ呼び方で、二行の検収伝票を扱う</summary>
+    <Fact>
+    Public Sub Register_read_back_change_and_delete_an_inspection_slip()
+        Dim cls As New CLS_D53_Kensyu(FK01.gcnnMain)
+        Dim hd As New CLS_D53_Kensyu.gtypKensyuHd
+        hd.Initialize()
+        hd.KAISYA_CD = "0001" : hd.TOKSK_CD = C_TOK : hd.GENBA_CD = C_GEN : hd.SOUKO_CD = "TD53"
+        hd.HENK_YMD = m_Ymd : hd.KENSYU_YMD = "" : hd.TAN_CD = "9999"
+        For i As Integer = 1 To 2
+            Dim bd As New CLS_D53_Kensyu.gtypKensyuBd
+            bd.Initialize()
+            bd.KENSYU_MEI_SEQ = i
+            bd.HIN_CD = If(i = 1, "TD53HINA", "TD53HINB") : bd.HIN_NM1 = If(i = 1, "テスト品A", "テスト品B")
+            bd.SUR = i
+            bd.KousinSiji = CLS_D53_Kensyu.enmKouSiji.Add
+            hd.Bd.Add(bd)
+        Next
+        Dim msg As String = "", wrn As String = ""
+        Dim mnt As String = Format(Now, "yyyy/MM/dd HH:mm:ss")
+        Dim noUri As New List(Of CLS_D11_Uri.gtypUriHd), lstHenk As New List(Of CLS_D13_Henk.gtypHenkyak)
+        '返却(D13): 行ごとに引き当てた出荷データ(画面が m_HenkNew に入れる項目)
+        For i As Integer = 1 To 2
+            Dim hk As New CLS_D13_Henk.gtypHenkyak
+            hk.Initialize()
+            hk.KAISYA_CD = "0001" : hk.SYUKKA_DATA_NO = 997300 + i : hk.KENSYU_MEI_SEQ = i
+            hk.HENK_YMD = m_Ymd : hk.HENK_SUR = i : hk.SOUKO_CD = "TD53"
+            lstHenk.Add(hk)
+        Next
+        Dim r1 As Integer = cls.InsertOneDenpyo(hd, noUri, noUri, lstHenk, mnt, True, msg, wrn) : Assert.True(r1 = 0, "r1 " & r1 & ":" & msg)
+        Assert.NotEqual(0, hd.KENSYU_DATA_NO)
+        Dim dsBd As DataSet = Nothing
+        FK01.gcnnMain.ExecuteAdapter("SELECT KAISYA_CD, KENSYU_DATA_NO, HIN_CD FROM D54_KENSYU_BD WHERE KENSYU_DATA_NO = " & hd.KENSYU_DATA_NO, dsBd, "")
+        Assert.Equal(2, dsBd.Tables(0).Rows.Count)
+
+        Dim got As New CLS_D53_Kensyu.gtypKensyuHd
+        Dim r2 As Integer = cls.GetOneDenpyo(hd.KENSYU_DATA_NO, got, msg) : Assert.True(r2 = 0, "r2 " & r2 & ":" & msg)
+        Assert.Equal(C_TOK, got.TOKSK_CD.Trim)
+        Assert.Equal(2, got.Bd.Count)
+        Assert.Equal(2D, got.Bd.First(Function(b) b.HIN_CD.Trim = "TD53HINB").SUR)
+
+        '変更: 二行目の数量を 4 に(更新は明細を削除して入れ直すので、残す行はすべて Add)
+        For i As Integer = 0 To got.Bd.Count - 1
+            Dim b As CLS_D53_Kensyu.gtypKensyuBd = got.Bd(i)
+            If b.HIN_CD.Trim = "TD53HINB" Then b.SUR = 4
+            b.KousinSiji = CLS_D53_Kensyu.enmKouSiji.Add
+            got.Bd(i) = b
+        Next
+        got.KousinSiji = CLS_D53_Kensyu.enmKouSiji.Upd
+        Dim r3 As Integer = cls.UpdateOneDenpyo(got, noUri, noUri, lstHenk, Format(Now, "yyyy/MM/dd HH:mm:ss"), True, msg, wrn) : Assert.True(r3 = 0, "r3 " & r3 & ":" & msg)
+        Dim again As New CLS_D53_Kensyu.gtypKensyuHd
+        Dim r4 As Integer = cls.GetOneDenpyo(got.KENSYU_DATA_NO, again, msg) : Assert.True(r4 = 0, "r4 " & r4 & ":" & msg)
+        Assert.Equal(4D, again.Bd.First(Function(b) b.HIN_CD.Trim = "TD53HINB").SUR)
+
+        Dim r5 As Integer = cls.DeleteOneDenpyo(again, Format(Now, "yyyy/MM/dd HH:mm:ss"), True, msg) : Assert.True(r5 = 0, "r5 " & r5 & ":" & msg)
+        Dim ds As DataSet = Nothing
+        FK01.gcnnMain.ExecuteAdapter("SELECT COUNT(*) AS N FROM D53_KENSYU_HD WHERE KAISYA_CD = '0001' AND TOKSK_CD = '" & C_TOK & "'", ds, "")
+        Assert.Equal(0, CInt(ds.Tables(0).Rows(0)("N")))
+    End Sub
+
+    <Fact>
+    Public Sub Deleting_a_slip_dated_before_the_input_range_is_refused()
+        Dim keep As String = FK01.gunyINP_MIN_YMD
+        Try
+            FK01.gunyINP_MIN_YMD = "20990101"
+            Dim hd As New CLS_D53_Kensyu.gtypKensyuHd
+            hd.Initialize()
+            hd.KAISYA_CD = "0001" : hd.KENSYU_DATA_NO = 997399 : hd.HENK_YMD = m_Ymd
+            Dim msg As String = ""
+            Assert.NotEqual(0, New CLS_D53_Kensyu(FK01.gcnnMain).DeleteOneDenpyo(hd, Format(Now, "yyyy/MM/dd HH:mm:ss"), True, msg))
+            Assert.Contains("入力可能年月日", msg)
+        Finally
+            FK01.gunyINP_MIN_YMD = keep
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Program_starts_once_the_maintenance_item_is_set()
+        '運用設定の整備商品コードが無いと画面は起動時に止まる: 商品マスタに整備商品を置き、運用設定に指定してから起動する
+        FK01.gcnnMain.RunSql("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_SYU_CD) VALUES ('0001', 'TD53SEIBI', N'テスト整備', 'T53')")
+        FK01.gcnnMain.RunSql("UPDATE C15_UNYO SET UNYO_VAL = 'TD53SEIBI' WHERE KAISYA_CD = '0001' AND PG_ID = '' AND TAN_CD = '' AND UNYO_KEY = 'SEIBI_HIN_CD'")
+        Using runner As New ProgramRunner("D53")
+            Dim handle As IntPtr = runner.Start()
+            Assert.False(runner.Process.HasExited, "FkHb_D53.exe ended at start")
+            Assert.NotEqual(IntPtr.Zero, handle)
+        End Using
+    End Sub
+End Class
