@@ -294,10 +294,18 @@ GO
 
 -- M62_HIN_SYU 商品種別: the slip classes (CLS_D11_Uri ...) refuse to start without one kind in use (FK07_SetHinsyuLst);
 -- the suite has no entry program for it (menu M62 is not in this source), C01 copies it from 9999.
+-- D57 整備売上入力 stops at Load without the kinds 041 整備, 051 滅損 and 052 全損 (GetOneHinSyu); SIYO_KBN 0 keeps them
+-- out of the item-kind lists the other slips offer.
 INSERT INTO M62_HIN_SYU (KAISYA_CD, HIN_SYU_CD, HIN_SYU_NM, HIN_SYU_RM, HIN_SYU_BNR, SIYO_KBN, JUNJO)
 VALUES
 ('9999', '001', N'在庫品', N'在庫品', 1, 1, 1),
-('0001', '001', N'在庫品', N'在庫品', 1, 1, 1)
+('0001', '001', N'在庫品', N'在庫品', 1, 1, 1),
+('9999', '041', N'整備', N'整備', 41, 0, 41),
+('9999', '051', N'滅損', N'滅損', 51, 0, 51),
+('9999', '052', N'全損', N'全損', 51, 0, 52),
+('0001', '041', N'整備', N'整備', 41, 0, 41),
+('0001', '051', N'滅損', N'滅損', 51, 0, 51),
+('0001', '052', N'全損', N'全損', 51, 0, 52)
 GO
 
 -- M01_KAZEI_HD / BD 課税区分 (tax categories): no program of the suite enters them; C22, D11, D31, D53 stop without a row.

@@ -1223,9 +1223,9 @@ exit_try:
         ' Ｍ３７配分マスター
         sbSqlstr.AppendLine(" LEFT JOIN M37_HAIHEN AS M37 ON ")
         sbSqlstr.AppendLine("   M37.HAIHEN_CD = D51.HENK_KBN AND ")
-        ' Only M37 rows flagged Kbn are used, so the same code under another HAIHEN_FL does
+        ' Only M37 rows flagged UriHenkyaku are used, so the same code under another HAIHEN_FL does
         ' not match.
-        sbSqlstr.AppendLine("   M37.HAIHEN_FL = " & genmHaihenFl.Kbn & " AND ")
+        sbSqlstr.AppendLine("   M37.HAIHEN_FL = " & genmHaihenFl.UriHenkyaku & " AND ")
         sbSqlstr.AppendLine("   M37.KAISYA_CD = '" & gstrKaiCd & "'")
 
         '社員マスターＪＯＩＮ

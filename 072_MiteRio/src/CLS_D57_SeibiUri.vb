@@ -1909,6 +1909,8 @@ Public Class CLS_D57_SeibiUri
             '売上データの削除
             Me.m_clsUri.m_Joken.Initialize()
             Me.m_clsUri.m_Joken.SeibiUriDataNo = PO_HdStruct.SEIBIURI_DATA_NO
+            ' Initialize turns blnNotSeibiUri on (sales slips without a maintenance sale); off, so the slips of this one are found
+            Me.m_clsUri.m_Joken.blnNotSeibiUri = False
 
             Dim tudiUriHd As New List(Of CLS_D11_Uri.gtypUriHd)
 
@@ -2483,6 +2485,8 @@ Public Class CLS_D57_SeibiUri
             '売上データの削除
             Me.m_clsUri.m_Joken.Initialize()
             Me.m_clsUri.m_Joken.SeibiUriDataNo = PO_HdStruct.SEIBIURI_DATA_NO
+            ' Initialize turns blnNotSeibiUri on (sales slips without a maintenance sale); off, so the slips of this one are found
+            Me.m_clsUri.m_Joken.blnNotSeibiUri = False
 
             Dim tudiUriHd As New List(Of CLS_D11_Uri.gtypUriHd)
 
@@ -2661,6 +2665,8 @@ Public Class CLS_D57_SeibiUri
             '売上データの削除
             Me.m_clsUri.m_Joken.Initialize()
             Me.m_clsUri.m_Joken.SeibiUriDataNo = PO_HdStruct.SEIBIURI_DATA_NO
+            ' Initialize turns blnNotSeibiUri on (sales slips without a maintenance sale); off, so the slips of this one are found
+            Me.m_clsUri.m_Joken.blnNotSeibiUri = False
 
             Dim tudiUriHd As New List(Of CLS_D11_Uri.gtypUriHd)
 

@@ -439,7 +439,7 @@ Partial Public Class FRM_D57_001
                 Select Case L_HideFld.MEISAI_KBN
                     Case enmMeisaiKbn.Kensyu
 
-                    Case enmMeisaiKbn.Etc1, enmMeisaiKbn.Etc2
+                    Case enmMeisaiKbn.Messon, enmMeisaiKbn.Zenson
                         '  SPREAD上のデータを取得する
                         With .Fld(0)
                             L_Sur = GetCellValue_Boolean(spd1_Main, PI_FirstRow + .Dan, .Retu)
@@ -453,7 +453,7 @@ Partial Public Class FRM_D57_001
                             L_Cnt = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                         End With
 
-                        ' For Etc1 and Etc2 a checked Fld(1) takes precedence: Fld(0) stays locked
+                        ' For Messon and Zenson a checked Fld(1) takes precedence: Fld(0) stays locked
                         ' while Fld(1) and Fld(3) to Fld(8) open. With only Fld(0) checked, just
                         ' the two checkboxes open.
                         If L_Seq = True Then

@@ -35,8 +35,8 @@ Partial Public Class FRM_D57_001
         Dim strMsgWrn As String = ""
         ' AndAlso binds tighter than OrElse. A warning is shown when either the main update or the
         ' sales-side update succeeded and left its own warning text.
-        If m_BgKousin.Result = FKDef.genmDbUpdate.Successful AndAlso m_BgKousin.SaiWrnMsg <> "" _
-            OrElse m_BgKousin.ResultSyukka = FKDef.genmDbUpdate.Successful AndAlso m_BgKousin.SaiWrnMsgUri <> "" Then
+        If m_BgKousin.Result = bgKousinResult.Ok AndAlso m_BgKousin.SaiWrnMsg <> "" _
+            OrElse m_BgKousin.ResultSyukka = bgKousinResult.Ok AndAlso m_BgKousin.SaiWrnMsgUri <> "" Then
             strMsgWrn = ""
             If m_BgKousin.SaiWrnMsg <> "" Then
                 strMsgWrn = m_BgKousin.SaiWrnMsg
@@ -50,7 +50,7 @@ Partial Public Class FRM_D57_001
         End If
         Select Case m_BgKousin.TaskType
             Case bgKousinType.DataInsert, bgKousinType.DataUpdate, bgKousinType.DataDelete
-                If m_BgKousin.Result <> FKDef.genmDbUpdate.Successful Then
+                If m_BgKousin.Result <> bgKousinResult.Ok Then
                     '更新中断ﾒｯｾｰｼﾞ
                     If m_BgKousin.ErrMsg = "" Then
                         m_BgKousin.ErrMsg = "バックグラウンド処理でエラーが発生しました。"
@@ -95,14 +95,14 @@ Partial Public Class FRM_D57_001
             Select Case m_BgKousin.Result
                 ' The mode changes only on Successful or Att. The defaults for the next entry are
                 ' reset only on Successful.
-                Case FKDef.genmDbUpdate.Successful, FKDef.genmDbUpdate.Att
+                Case bgKousinResult.Ok, bgKousinResult.Warikomi
 
                     Select Case m_BgKousin.TaskType
 
                         Case bgKousinType.DataInsert
                             SubChangeMode(MyMode.Add_1)
 
-                            If m_BgKousin.Result = FKDef.genmDbUpdate.Successful Then
+                            If m_BgKousin.Result = bgKousinResult.Ok Then
                                 '初期伝票日付設定
                                 m_KjnDate.DefaultDenYmd = m_SeibiUriNew.URI_YMD
 
@@ -117,7 +117,7 @@ Partial Public Class FRM_D57_001
                             ' box. Otherwise it goes to the acceptance number.
                             If m_Saiban.SAIBANHOU <> FKDef.genmSaibanHou.Nyuryoku Then
                                 '自動採番で登録出来たら次の採番№を設定する
-                                If m_BgKousin.Result = FKDef.genmDbUpdate.Successful Then
+                                If m_BgKousin.Result = bgKousinResult.Ok Then
                                     ' Proposes the next slip number after an automatic-number
                                     ' save, for example 1200 → 1201. Modified is reset so the
                                     ' proposal is not treated as a user edit.
@@ -183,7 +183,7 @@ Partial Public Class FRM_D57_001
 
             ' After a successful update or delete, replays an F4 key press on the slip number box.
             If m_bAutoDenpyoBox = True Then
-                If m_BgKousin.Result = FKDef.genmDbUpdate.Successful Then
+                If m_BgKousin.Result = bgKousinResult.Ok Then
                     If m_Mode = MyMode.Edit_1 OrElse m_Mode = MyMode.Delete_1 Then
                         txtSeibiUriNo_KeyDown(txtSeibiUriNo, New KeyEventArgs(Keys.F4))
                     End If

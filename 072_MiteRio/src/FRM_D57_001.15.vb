@@ -274,23 +274,39 @@ Partial Public Class FRM_D57_001
         Zenson = 102
     End Enum
     ''' <summary>
-    ''' Col1 to Col9 are the nine displayed columns, so Count_Dsp and SpdHideFldLstIdx are both 9:
-    ''' the hidden field list takes the first index after them, and Count_All is 9 + 1 = 10. Adding
-    ''' a displayed column means moving all three.
+    ''' The nine displayed columns in the order SetSpdInfo lays them out (Retu 0 to 8), then the
+    ''' hidden column that holds the row's index into m_SpdHideFldLst. dspFldCnt and SIKIRICHK are
+    ''' both 9, and AllFldCnt is 9 + 1 = 10. The second names are those ShowSetumei and the editor
+    ''' handlers use for the same columns (on 滅損/全損/整備 rows: 数量, 単価, 原単価, 仕入先).
     ''' </summary>
     Private Enum fldId As Integer
-        Col1 = 0
-        Col2 = 1
-        Col3 = 2
-        Col4 = 3
-        Col5 = 4
-        Col6 = 5
-        Col7 = 6
-        Col8 = 7
-        Col9 = 8
-        Count_Dsp = 9
-        SpdHideFldLstIdx = 9
-        Count_All = 10
+        SYORI_SUMI_CHK = 0              '処理済
+        SEQ_CHK = 1                     '請求する
+        HINBAN = 2                      '種別
+        HINMEI = 3                      '品名
+        HOJYOSETSU = 4                  '規格 / 数量
+        SYOZAI_CD = 5                   'リース止日 / 単価
+        SYOZAI_NM = 6                   '返却数 / 原単価
+        COLOR_CD = 7                    '備考
+        COLOR_NM = 8                    '仕入先
+        dspFldCnt = 9
+        SIKIRICHK = 9                   '非表示:m_SpdHideFldLstの添字
+        AllFldCnt = 10
+
+        SYORI_ZUMI = SYORI_SUMI_CHK
+        SEIKYUSURU = SEQ_CHK
+        SYUBETU = HINBAN
+        KIKAKU = HOJYOSETSU
+        LEASE_END_YMD = SYOZAI_CD
+        Tanka = SYOZAI_CD
+        HENK_SU = SYOZAI_NM
+        HIKIUUKINGAKU = SYOZAI_CD
+        HIKIUUKINGAKU_SUM = SYOZAI_NM
+        ZEIGAKU = SYOZAI_NM
+        BIKOU = COLOR_CD
+        SIIRESAKI_CD = COLOR_NM
+        SIIRESAKI_NM = COLOR_NM
+        MEISAI_KBN = SIKIRICHK
     End Enum
 
     Private Structure typKengen
@@ -326,7 +342,7 @@ Partial Public Class FRM_D57_001
             ' The editor is hidden and the current row's Col1 cell made active before the font is
             ' replaced.
             HideEditor(True)    'エディタ隠し
-            spd1.ActiveSheet.SetActiveCell(m_curRow, m_SpdInfo.Fld(fldId.Col1).Retu)
+            spd1.ActiveSheet.SetActiveCell(m_curRow, m_SpdInfo.Fld(fldId.SYORI_SUMI_CHK).Retu)
             fo_Day = Me.Font
             ' Only the font name is kept; the style goes back to regular and the unit to points.
             Me.Font = New System.Drawing.Font(fo_Day.Name, PI_fontSize)

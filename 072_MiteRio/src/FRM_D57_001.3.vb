@@ -20,16 +20,6 @@ Partial Public Class FRM_D57_001
     '------------------------------------------------------------------------------------------------
     '画面名称
     'マスタキック用
-    ''' <summary>
-    ''' Program ID and executable name are passed to KickMstExe_NoWait when the customer master is
-    ''' opened.
-    ''' </summary>
-    Private Const C_TOKMST_EXENAME = "SeldaFen_M32.exe"
-    ''' <summary>
-    ''' Program ID and executable name are passed to KickMstExe_NoWait when the site master is
-    ''' opened.
-    ''' </summary>
-    Private Const C_GENBAMST_EXENAME = "SeldaFen_M33.exe"
 
 
     ''' <summary>

@@ -39,7 +39,7 @@ Partial Public Class FRM_D57_001
         '------------------------------
         If PI_Row <> -1 Then
             '行区分取得 ⇒ 行非表示項目情報の内容切り替え
-            intMae_Kbn = GetCellValue_Integer(spd1_Main, PI_Row + m_SpdInfo.Fld(spd_60_Col.MEISAI_KBN).Dan, m_SpdInfo.Fld(spd_60_Col.MEISAI_KBN).Retu)        '明細区分
+            intMae_Kbn = GetCellValue_Integer(spd1_Main, PI_Row + m_SpdInfo.Fld(fldId.MEISAI_KBN).Dan, m_SpdInfo.Fld(fldId.MEISAI_KBN).Retu)        '明細区分
             ' The row's kind value is used directly as the index into m_SpdHideFldLst, so the list
             ' must hold an entry for every kind value a row can carry. When PI_Row is -1 this is
             ' skipped and the freshly created record is used instead.
@@ -103,7 +103,7 @@ Partial Public Class FRM_D57_001
                 ' columns for other fields. On those rows KIKAKU holds the quantity, LEASE_END_YMD
                 ' the unit price and HENK_SU the cost unit price.
                 Select Case intFld
-                    Case spd_60_Col.SYORI_ZUMI          '処理済
+                    Case fldId.SYORI_ZUMI          '処理済
                         ' A kind of 0 marks a row carried over from the inspection entry, and its
                         ' help text says the row is display-only.
                         If mea_typSpdHideFld.MEISAI_KBN = 0 Then
@@ -111,12 +111,12 @@ Partial Public Class FRM_D57_001
                         Else
                             lblSetumei.Text = "【処理済】ﾁｪｯｸをＯＮにすると、整備売上済になります。また、「請求する」ﾁｪｯｸをＯＮにすると、自動でﾁｪｯｸＯＮになります。"
                         End If
-                    Case spd_60_Col.SEIKYUSURU          '請求する
+                    Case fldId.SEIKYUSURU          '請求する
                         lblSetumei.Text = "【請求する】ﾁｪｯｸをＯＮにすると、売上データを作成します。ただし、数量０の場合は売上データ作成しません。"
-                    Case spd_60_Col.SYUBETU             '種別
+                    Case fldId.SYUBETU             '種別
                         lblSetumei.Text = "【種別】明細行の種別を表示します。「滅失」「全損」「整備」のいづれかが表示されます。"
 
-                    Case spd_60_Col.HINMEI              '品名
+                    Case fldId.HINMEI              '品名
                         If mea_typSpdHideFld.MEISAI_KBN = 0 Then
                             lblSetumei.Text = "【品名】検収入力で入力した情報を表示します。入力できません。"
                         Else
@@ -128,7 +128,7 @@ Partial Public Class FRM_D57_001
                                 lblSetumei.Text = "【品名/整備名】整備の名称を入力します。売上データの品名になります。"
                             End If
                         End If
-                    Case spd_60_Col.KIKAKU              '規格
+                    Case fldId.KIKAKU              '規格
                         If mea_typSpdHideFld.MEISAI_KBN = 0 Then
                             lblSetumei.Text = "【" & FK01.gstrKIKAKU_TITLE & "】検収入力で入力した情報を表示します。入力できません。"
                         Else
@@ -140,7 +140,7 @@ Partial Public Class FRM_D57_001
                                 lblSetumei.Text = "【数量】整備明細の数量を入力します。"
                             End If
                         End If
-                    Case spd_60_Col.LEASE_END_YMD       'リース止日
+                    Case fldId.LEASE_END_YMD       'リース止日
                         If mea_typSpdHideFld.MEISAI_KBN = 0 Then
                             lblSetumei.Text = "【リース止日】検収入力で入力した情報を表示します。入力できません。"
                         Else
@@ -152,7 +152,7 @@ Partial Public Class FRM_D57_001
                                 lblSetumei.Text = "【単価】整備明細の単価を入力します。"
                             End If
                         End If
-                    Case spd_60_Col.HENK_SU             '返却数
+                    Case fldId.HENK_SU             '返却数
                         If mea_typSpdHideFld.MEISAI_KBN = 0 Then
                             lblSetumei.Text = "【今回返却数】検収入力で入力した情報を表示します。入力できません。"
                         Else
@@ -164,7 +164,7 @@ Partial Public Class FRM_D57_001
                                 lblSetumei.Text = "【単価】整備明細の原単価を入力します。"
                             End If
                         End If
-                    Case spd_60_Col.BIKOU               '備考(返却検収)
+                    Case fldId.BIKOU               '備考(返却検収)
                         If mea_typSpdHideFld.MEISAI_KBN = 0 Then
                             lblSetumei.Text = "【備考(検収)】検収入力で入力した情報を表示します。入力できません。"
                         Else
@@ -176,7 +176,7 @@ Partial Public Class FRM_D57_001
                                 lblSetumei.Text = "【備考(整備)】整備明細の備考を入力します。売上データの備考にセットされます。"
                             End If
                         End If
-                    Case spd_60_Col.SIIRESAKI_CD        '仕入先(検収)
+                    Case fldId.SIIRESAKI_CD        '仕入先(検収)
                         '### 2016.08.04 仕入先入力追加　START  ###############################################################################
                         If mea_typSpdHideFld.MEISAI_KBN = 0 Then
                             lblSetumei.Text = "【仕入先(検収)】検収入力で入力した情報を表示します。入力できません。"

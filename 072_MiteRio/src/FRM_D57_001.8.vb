@@ -203,7 +203,7 @@ Partial Public Class FRM_D57_001
                 iRtn = m_clsSeibiUri.GetDenpyoLst(lst, PO_ErrMsg,
                                         True)       'True=最新データ取得（排他処理の為）
                 Select Case iRtn
-                    Case LIBSV_RTN_NO_DATA                  '該当なし
+                    Case Com01Def.Com01Err.Inv                  '該当なし
                         '処理なし
                     Case 0
                         ' An existing number is a warning, not an error. The default button is No,
@@ -235,7 +235,7 @@ Partial Public Class FRM_D57_001
                                                           False)
             If iRtn <> 0 Then
                 PO_FocusCtl = txtKensyuNo
-                If iRtn = LIBSV_RTN_NO_DATA Then
+                If iRtn = Com01Def.Com01Err.Inv Then
                     PO_ErrMsg = "指定された検収Noには整備売上可能な明細が存在しません。"
                 End If
                 Exit Function
@@ -245,7 +245,7 @@ Partial Public Class FRM_D57_001
             iRtn = GetTokskStruct(m_KensyuOld.TOKSK_CD, MstDef.defFindSiyoKbn.All)
             If iRtn <> 0 Then
                 PO_FocusCtl = txtKensyuNo
-                If iRtn = LIBSV_RTN_NO_DATA Then
+                If iRtn = Com01Def.Com01Err.Inv Then
                     PO_ErrMsg = "検収伝票に指定された得意先コードは存在しません"
                 End If
                 Exit Function
@@ -267,7 +267,7 @@ Partial Public Class FRM_D57_001
                     g_GenbaRec = gusrFK02_Genba
                 Else
                     PO_FocusCtl = txtKensyuNo
-                    If iRtn = LIBSV_RTN_NO_DATA Then
+                    If iRtn = Com01Def.Com01Err.Inv Then
                         PO_ErrMsg = "検収伝票に指定された現場コードは存在しません"
                     End If
                     Exit Function
@@ -347,7 +347,7 @@ Partial Public Class FRM_D57_001
                                               False)
             If iRtn <> 0 Then
                 PO_FocusCtl = txtSeibiUriNo
-                If iRtn = LIBSV_RTN_NO_DATA Then
+                If iRtn = Com01Def.Com01Err.Inv Then
                     If PI_IsQuickEdit Then
                         ' Quick edit names the data number in the message, because the user typed
                         ' no slip number.
@@ -374,7 +374,7 @@ Partial Public Class FRM_D57_001
                                             False)
             If iRtn <> 0 Then
                 PO_FocusCtl = txtSeibiUriNo
-                If iRtn = LIBSV_RTN_NO_DATA Then
+                If iRtn = Com01Def.Com01Err.Inv Then
                     If PI_IsQuickEdit Then
                         PO_ErrMsg = "指定された検収伝票は既に削除されています。" & vbCrLf & _
                                     "（検収データNo[" & m_SeibiUriOld.KENSYU_DATA_NO & "]）"
@@ -412,7 +412,7 @@ Partial Public Class FRM_D57_001
                 iRtn = GetTokskStruct(.D53_TOKSK_CD, MstDef.defFindSiyoKbn.All)
                 If iRtn <> 0 Then
                     PO_FocusCtl = txtKensyuNo
-                    If iRtn = LIBSV_RTN_NO_DATA Then
+                    If iRtn = Com01Def.Com01Err.Inv Then
                         PO_ErrMsg = "システムエラーです。" & vbCrLf & vbCrLf & _
                                     "指定伝票の得意先コード（" & .D53_TOKSK_CD & "）が得意先マスタから削除されているため、" & vbCrLf & _
                                     "処理を続行できません"
@@ -428,7 +428,7 @@ Partial Public Class FRM_D57_001
                         '処理なし
                     Else
                         PO_FocusCtl = txtSeibiUriNo
-                        If iRtn = LIBSV_RTN_NO_DATA Then
+                        If iRtn = Com01Def.Com01Err.Inv Then
                             PO_ErrMsg = "システムエラーです。" & vbCrLf & vbCrLf & _
                                         "指定伝票の現場コード（" & .D53_GENBA_CD & "）が現場マスタから削除されているため、" & vbCrLf & _
                                         "処理を続行できません"

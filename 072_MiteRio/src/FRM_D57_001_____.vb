@@ -34,6 +34,9 @@ Partial Public Class FRM_D57_001
     '入力・表示可能なスプレッドのデータ行数（1行のみ）
     Private Const C_SPD_DANSUU_ONELINE As Integer = 1
 
+    'メソッド名の接頭辞（ThisMethod 用）
+    Private Const R_Header As String = "FRM_D57_001."
+
     '他メニューコールの際に使用するPGID
     ''' <summary>
     ''' Each PGID goes with the executable name that shares its prefix (HINMST, TOKMST, GENBAMST).

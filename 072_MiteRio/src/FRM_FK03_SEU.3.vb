@@ -153,7 +153,7 @@ Partial Public Class FRM_FK03_SEU
 
                 If DispSetting_By_DenpyoKinou(PO_ErrMsg) <> 0 Then Exit Try
 
-                If m_InitialCond.Default_LogData = gtEnumDefLogData.None Then
+                If m_InitialCond.Default_LogData = genmFK03SeuInitialCond_LogData.OutOfUse Then
                     ' =========================
                     lblLogData_Title.Visible = False
                     With pnlLogData

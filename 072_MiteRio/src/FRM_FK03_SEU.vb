@@ -177,4 +177,13 @@ Partial Public Class FRM_FK03_SEU
     ''' </summary>
     Private Declare Ansi Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
+    ''' <summary>
+    ''' Closing the form (SelectData, Cancel) validates the active control, as on Windows. Mono's Form.Close validates
+    ''' every child instead, and the empty 現場 code box (linked to an empty 得意先) then stops the selection with
+    ''' "得意先コードを指定してください".
+    ''' </summary>
+    Public Overrides Function ValidateChildren() As Boolean
+        Return Me.Validate()
+    End Function
+
 End Class

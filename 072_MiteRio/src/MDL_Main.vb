@@ -125,3 +125,12 @@ Module MDL_Main
     End Sub
 
 End Module
+
+' 共通の戻り値（呼び出し側が FKCom.～ で参照する）。RET_SUCCESS / RET_WARNING は FK01.FK01_FncCheckHyojiPG の
+' 戻り値（0:表示中でない 15:表示中）に合わせる。
+Module FKCom
+    Public Const RET_SUCCESS As Integer = 0                 '正常
+    Public Const RET_SUCCESS_BUT_CYUDAN As Integer = 1      '正常（該当なしで中断）
+    Public Const RET_WARNING As Integer = 15                '警告（表示中）
+    Public Const RET_DB_ERR As Integer = -255               '異常
+End Module
