@@ -90,5 +90,12 @@ Partial Public Class FRM_FK03_KEN
 
 #End Region
 
+    ''' <summary>
+    ''' Closing the form validates the active control, as on Windows. Mono's Form.Close validates every child instead,
+    ''' and the empty 現場 code box (tied to an empty 得意先) then stops the selection with「得意先コードを指定してください」.
+    ''' </summary>
+    Public Overrides Function ValidateChildren() As Boolean
+        Return Me.Validate()
+    End Function
 
 End Class

@@ -284,5 +284,12 @@ Public Class FRM_COM01_001
 
     End Sub
 
+    ''' <summary>
+    ''' Closing the form validates the active control, as on Windows. Mono's Form.Close validates every child instead,
+    ''' and code boxes never entered (a 現場 box tied to an empty 得意先) then look up their masters and show messages.
+    ''' </summary>
+    Public Overrides Function ValidateChildren() As Boolean
+        Return Me.Validate()
+    End Function
 
 End Class

@@ -158,4 +158,40 @@ Public Class D53Tests
             Assert.NotEqual(IntPtr.Zero, handle)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub Search_dialog_picks_a_registered_slip()
+        '画面の伝票No F4 と同じく検収参照(FRM_FK03_KEN)を開き、検索して一行目を選ぶ
+        Dim cls As New CLS_D53_Kensyu(FK01.gcnnMain)
+        Dim hd As New CLS_D53_Kensyu.gtypKensyuHd
+        hd.Initialize()
+        hd.KAISYA_CD = "0001" : hd.TOKSK_CD = C_TOK : hd.GENBA_CD = C_GEN : hd.SOUKO_CD = "TD53"
+        hd.HENK_YMD = m_Ymd : hd.KENSYU_YMD = m_Ymd : hd.TAN_CD = "9999"
+        Dim bd As New CLS_D53_Kensyu.gtypKensyuBd
+        bd.Initialize()
+        bd.KENSYU_MEI_SEQ = 1 : bd.HIN_CD = "TD53HINA" : bd.HIN_NM1 = "テスト品A" : bd.SUR = 1
+        bd.KousinSiji = CLS_D53_Kensyu.enmKouSiji.Add
+        hd.Bd.Add(bd)
+        Dim msg As String = "", wrn As String = ""
+        Dim noUri As New List(Of CLS_D11_Uri.gtypUriHd)
+        Assert.True(cls.InsertOneDenpyo(hd, noUri, noUri, New List(Of CLS_D13_Henk.gtypHenkyak), Format(Now, "yyyy/MM/dd HH:mm:ss"), True, msg, wrn) = 0, msg)
+
+        FK03Ken.m_SansyoInfo.Initialize()
+        Dim cond As New FK03Ken.gtypFK03KenInitialCond
+        cond.Default_LogData = FK03Ken.genmFK03KenInitialCond_LogData.OutOfUse
+        Using f As New FRM_FK03_KEN(cond)
+            f.Show()
+            f.btnSearch.PerformClick()
+            Dim limit As Date = Now.AddSeconds(20)
+            While f.spd1_Main.RowCount = 0 AndAlso Now < limit
+                Application.DoEvents()
+                Threading.Thread.Sleep(50)
+            End While
+            Assert.True(f.spd1_Main.RowCount > 0, "検索結果なし")
+            f.spd1_Main.SetActiveCell(0, 0)
+            f.btnSelect.PerformClick()
+            Assert.False(f.Visible)
+        End Using
+        Assert.Equal(hd.KENSYU_DATA_NO, FK03Ken.m_SansyoInfo.SelLst(0).KENSYU_DATA_NO)
+    End Sub
 End Class
