@@ -8,6 +8,7 @@ Public Class ProgramStartTests
 
     <Theory>
     <InlineData("M66")>
+    <InlineData("MR42")>
     <InlineData("D57")>
     <InlineData("D31")>
     <InlineData("D11")>
