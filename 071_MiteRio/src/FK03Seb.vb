@@ -121,6 +121,8 @@ Public Module FK03Seb
             End If
 
             m_SansyoForm.ShowDialog(PI_OwnerForm)
+            'Mono: 隠して閉じたダイアログの後も呼び出し元の画面を使えるようにする
+            PI_OwnerForm.Enabled = True
 
             If m_SansyoInfo.IsSelected Then
                 PO_SelLst = m_SansyoInfo.SelLst

@@ -53,6 +53,8 @@ Public Module FK03SEU
                 End If
             End If
             m_SansyoForm.ShowDialog(PI_OwnerForm)
+            'Mono: 隠して閉じたダイアログの後も呼び出し元の画面を使えるようにする
+            PI_OwnerForm.Enabled = True
             If m_SansyoInfo.IsSelected Then
                 ' The caller's variable is replaced by the list in m_SansyoInfo, not filled.
                 ' Initialize creates a new list on each call, so a list handed out earlier is not

@@ -142,4 +142,23 @@ Public Class D57Tests
         Assert.Equal(0, lst.Count)
     End Sub
 
+    <Fact>
+    Public Sub Closing_the_slip_search_leaves_the_slip_screen_usable()
+        '伝票No F4 と同じく整備売上参照(FK03SEU)を開き、取消で閉じる: 閉じたダイアログは隠されるだけなので、呼び出し元が使えるままか
+        Using owner As New Form
+            owner.Show()
+            Dim t As New Timer With {.Interval = 200}
+            AddHandler t.Tick, Sub()
+                                   If FK03SEU.m_SansyoForm IsNot Nothing AndAlso FK03SEU.m_SansyoForm.Visible Then
+                                       t.Stop()
+                                       FK03SEU.m_SansyoForm.btnCancel.PerformClick()
+                                   End If
+                               End Sub
+            t.Start()
+            Dim lst As New List(Of FK03SEU.gtypFK03Seu)
+            Assert.Equal(100, FK03SEU.ShowSansyo(owner, lst))
+            t.Dispose()
+            Assert.True(owner.Enabled)
+        End Using
+    End Sub
 End Class
