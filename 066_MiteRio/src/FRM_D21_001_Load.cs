@@ -1,7 +1,7 @@
 // Part 066 (D21 発注入力): the start of FRM_D21_001 and its function keys, which no file of the first
 // commit holds: Load (tells the menu it is shown, builds the slip classes, the grid from SetSpdInfo and its
 // styles, the slip-kind / item-kind / tax lists, the dates, and enters 新規 or the mode the menu asked for),
-// F5 更新 (screen -> m_HtuNew, ErrCheck_2, UpdateBdList, then bgwKousin), F6 取消, F7 新規, F8 修正, F9 削除,
+// F5 更新 (screen -> m_HtuNew, ErrCheck_2, UpdateBdList, then bgwKousin), F6 取消, F7 新規, F8 修正, F9 削除, F10 複写 (SubModeCopyAdd_2),
 // F11 明細拡大, the key fields' Enter (supplier -> SubModeAdd_2, order No -> SubModeEdit_2) and closing.
 using System;
 using System.Collections.Generic;
@@ -353,6 +353,67 @@ namespace MiteRio
         protected override void SubF9Syori()
         {
             SubModeEdit_1(MyMode.Delete_1);
+        }
+
+        // F10 複写：表示中の伝票をコピーして新規伝票の入力へ（仕入先は同じ）
+        protected override void SubF10Syori()
+        {
+            HideEditor(false);
+            MDL_Main.g_CopySetting.Old_TAX_PROC_FL = m_HtuOld.TAX_PROC_FL;
+            m_HtuOld.Initialize();
+            SetHtuFromScreen();
+            SubModeCopyAdd_2();
+        }
+
+        // 複写した伝票（m_HtuNew）を新しい発注Noの新規伝票にする。内外税区分が仕入先マスタと違えば金額を求め直す
+        private void SubModeCopyAdd_2()
+        {
+            string strMsg = "";
+            bool bExistTaxLine = false;
+            var copy = m_HtuNew;
+            try
+            {
+                Enabled = false;
+                HensuuClear_On_DataInput();
+                if (GetSirskStruct(copy.SIRSK_CD, "", MstDef.defFindSiyoKbn.SiyoOn) != 0)
+                {
+                    strMsg = "複写元の仕入先は削除されたか、使用区分をOFFにされました。";
+                    return;
+                }
+                if (FK01.FK01_GetSaiban(false, "0", copy.DEN_YMD, ref m_Saiban.SAIBANHOU, ref m_Saiban.DATA_NO, ref m_Saiban.DEN_NO, ref strMsg, ref m_Saiban.MIN_NO, ref m_Saiban.MAX_NO) != 0)
+                    return;
+                txtHtuNo.Text = m_Saiban.SAIBANHOU == FKDef.genmSaibanHou.Nyuryoku ? "" : Conversions.ToString(m_Saiban.DEN_NO);
+                txtHtuNo.Modified = false;
+                txtJyuNo.Text = "";
+                txtJyuNo.Modified = false;
+
+                m_Target.HDATA_NO = 0;
+                m_Target.JDATA_NO = 0;
+                m_Target.GENKAKE_FL = copy.GENKAKE_FL;
+                m_Target.TAX_PROC_FL = m_Sirsk.TAX_PROC_FL;
+                SetZeiKbnText(m_Target.GENKAKE_FL, m_Target.TAX_PROC_FL);
+                m_FK08SirTnkArg.ZeiType = m_Target.TAX_PROC_FL == FKDef.genmTaxProcFl.DenUti ? FK08.FK08ZeiType.Komi : FK08.FK08ZeiType.Nuki;
+                ResetKjnDate(copy.DEN_YMD, copy.NOUKI_YMD);
+
+                m_HtuNew = copy;
+                int ret = MDL_Main.g_CopySetting.Old_TAX_PROC_FL != m_Target.TAX_PROC_FL
+                    ? ReCalcKinFields_ForTaxProcFlChanging(ref strMsg)
+                    : PullOutTaxInfoFromBdList_ForCopyAdd(ref bExistTaxLine, ref strMsg);
+                if (ret != 0 || SetSpdFromList(m_HtuNew.Bd, ref strMsg) != 0)
+                    return;
+                RefreshTotal(-1);
+                SubChangeMode(MyMode.Add_2);
+            }
+            catch (Exception ex)
+            {
+                strMsg = ExMsg(ex);
+            }
+            finally
+            {
+                Enabled = true;
+                if (strMsg != "")
+                    MessageBox.Show(strMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+            }
         }
 
         protected override void SubF11Syori()

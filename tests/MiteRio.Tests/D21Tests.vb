@@ -3,7 +3,7 @@ Imports System.Windows.Forms
 Imports Xunit
 
 ''' <summary>
-''' D21 発注入力: 新規登録(２明細)・読込み(修正モードで表示)・修正・削除と、必須項目の検査を、FRM_D21_001 の手順
+''' D21 発注入力: 新規登録(２明細)・読込み(修正モードで表示)・修正・削除・複写(F10)と、必須項目の検査を、FRM_D21_001 の手順
 ''' (Load → 仕入先で SubModeAdd_2 → 明細入力 → SubDataKousin、発注Noで FindHDataNo → SubModeEdit_2) のとおりに
 ''' 呼ぶ(C# の private なので reflection で)。更新はバックグラウンドでなく同じスレッドで行う(SubDataKousin(False))。
 ''' </summary>
@@ -129,6 +129,46 @@ Public Class D21Tests
             Assert.Equal(0, CInt(CallForm(f, "SubDataKousin", False)))
             Assert.StartsWith("Ok", BgResult(f))
             Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM D21_HTU_HD WHERE KAISYA_CD = '0001' AND HDATA_NO = " & hdataNo)))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Slip_is_copied_to_a_new_slip()
+        Using f As New FRM_D21_001()
+            f.Show()
+            f.txtSirskCd.Text = C_SIRSK
+            CallForm(f, "txtSirskCd_Validated", f.txtSirskCd, EventArgs.Empty)
+            CallForm(f, "SubModeAdd_2")
+            f.txtNoukiYmd.Text = f.txtDenYmd.Text
+            PutLine(f, 0, "TD21HINA", 2D, 100D)
+            CallForm(f, "SpdAddNewRow", 3)
+            PutLine(f, 3, "TD21HINB", 3D, 50D)
+            f.txtTanCd.Text = ProgramRunner.C_TAN_CD
+            Assert.Equal(0, CInt(CallForm(f, "SubDataKousin", False)))
+            Dim htuNo As String = CStr(Scalar("SELECT HTU_NO FROM D21_HTU_HD WHERE KAISYA_CD = '0001' AND SIRSK_CD = '" & C_SIRSK & "'")).Trim()
+
+            '複写：発注Noで表示して F10、新しい発注Noの新規伝票として更新
+            CallForm(f, "SubModeEdit_1", Mode(f, "Edit_1"))
+            f.txtHtuNo.Text = htuNo
+            Dim args() As Object = {htuNo, ""}
+            Assert.True(CInt(CallForm(f, "FindHDataNo", args)) = 0, CStr(args(1)))
+            CallForm(f, "SubModeEdit_2", Mode(f, "Edit_2"))
+            CallForm(f, "SubF10Syori")
+            Assert.Equal("Add_2", FieldOf(f, "m_Mode").ToString())
+            Assert.NotEqual(htuNo, f.txtHtuNo.Text.Trim())
+            Assert.Equal(0, CInt(CallForm(f, "GetInt", 3, Fld(f, "HMEI_SEQ"))))
+            AssertChecksPass(f)
+            Assert.Equal(0, CInt(CallForm(f, "SubDataKousin", False)))
+            Assert.StartsWith("Ok", BgResult(f))
+            Dim sql As String = "SELECT B.HIN_CD, B.KIN FROM D22_HTU_BD AS B JOIN D21_HTU_HD AS H ON H.KAISYA_CD = B.KAISYA_CD AND H.HDATA_NO = B.HDATA_NO" &
+                " WHERE H.KAISYA_CD = '0001' AND H.SIRSK_CD = '" & C_SIRSK & "' AND H.HTU_NO <> '" & htuNo & "' AND B.HIN_CD LIKE 'TD21HIN%' ORDER BY B.LINE_NO"
+            Dim ds As New DataSet
+            Assert.True(FK01.gcnnMain.ExecuteAdapter(sql, ds, "") = Com01Def.Com01Err.Ok, sql)
+            Assert.Equal(2, ds.Tables(0).Rows.Count)
+            Assert.Equal("TD21HINA", CStr(ds.Tables(0).Rows(0)("HIN_CD")).Trim())
+            Assert.Equal(200D, CDec(ds.Tables(0).Rows(0)("KIN")))
+            Assert.Equal("TD21HINB", CStr(ds.Tables(0).Rows(1)("HIN_CD")).Trim())
+            Assert.Equal(150D, CDec(ds.Tables(0).Rows(1)("KIN")))
         End Using
     End Sub
 
