@@ -1,3 +1,5 @@
+Imports System.Reflection
+Imports System.Windows.Forms.DataVisualization.Charting
 Imports Xunit
 
 ''' <summary>
@@ -127,6 +129,54 @@ Public Class LU01Tests
     <Fact>
     Public Sub SetDefaultJoken_rejects_an_unknown_report_name()
         Assert.True(Cell("SetDefaultJoken", {Activator.CreateInstance(MDL_LU01_Main.m_curJoken.GetType()), "存在しない条件", ""}) < 0)
+    End Sub
+
+    <Fact>
+    Public Sub Graph_F8_charts_the_customers_sales_and_gross_profit_as_bars()
+        FK01.gstrPgID = "LU01"
+        Using frm As New SalesDetailForm
+            frm.Show()
+            frm.txtDenYmdFr.Text = "20240501"
+            frm.txtDenYmdTo.Text = "20240531"
+            frm.txtTokskCd.Text = "LU01TOK"
+            frm.GetType().GetMethod("btnSearch_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, {Nothing, EventArgs.Empty})
+            ' 並び順・順位のダイアログは OK で閉じ、表示されたグラフを描いてから閉じる
+            Dim chart As Chart = Nothing, bmp As Bitmap = Nothing
+            Dim tm As New Timer With {.Interval = 200}
+            AddHandler tm.Tick, Sub()
+                                    For Each fm As Form In Application.OpenForms
+                                        If TypeOf fm Is FRM_LU01_004 Then
+                                            CType(fm, FRM_LU01_004).btnOk.PerformClick()
+                                            Exit For
+                                        ElseIf TypeOf fm Is FRM_COM01_chart Then
+                                            tm.Stop()
+                                            chart = CType(fm, FRM_COM01_chart).chrtMain
+                                            bmp = New Bitmap(chart.Width, chart.Height)
+                                            chart.DrawToBitmap(bmp, New Rectangle(0, 0, chart.Width, chart.Height))
+                                            fm.Close()
+                                            Exit For
+                                        End If
+                                    Next
+                                End Sub
+            tm.Start()
+            frm.GetType().GetMethod("SubF8Syori", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, Nothing)
+            Assert.NotNull(chart)
+            Assert.StartsWith("得意先金額順位表", chart.Titles(0).Text)
+            Assert.Equal({"売上金額", "粗利金額"}, chart.Series.Select(Function(sr) sr.Name).ToArray())
+            Dim dt As DataTable = CType(chart.DataSource, DataTable)
+            Assert.Equal(1, dt.Rows.Count)
+            Assert.Equal("LU01得意", CStr(dt.Rows(0)(chart.Series(0).XValueMember)).Trim)
+            Assert.Equal(1980D, CDec(dt.Rows(0)("TARGET_KIN")))
+            ' 売上金額の棒(Crimson)と粗利金額の棒(DodgerBlue)が描かれている
+            Dim colors As New HashSet(Of Integer)
+            For x As Integer = 0 To bmp.Width - 1 Step 2
+                For y As Integer = 0 To bmp.Height - 1 Step 2
+                    colors.Add(bmp.GetPixel(x, y).ToArgb())
+                Next
+            Next
+            Assert.Contains(Color.Crimson.ToArgb(), colors)
+            Assert.Contains(Color.DodgerBlue.ToArgb(), colors)
+        End Using
     End Sub
 
 End Class
