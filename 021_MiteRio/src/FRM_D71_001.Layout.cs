@@ -71,6 +71,7 @@ namespace MiteRio
             // 伝票指定
             AddTitle(pnlKey, "伝票No", 8, 6);
             this.txtDenNo = Place(pnlKey, new Ctl_GcCdBox(), "txtDenNo", 96, 6, 90);
+            this.txtDenNo.orgNeedValidCheck = false;     // 伝票No はマスタのコードではない（得意先として確かめると消える）
             AddTitle(pnlKey, "得意先", 200, 6);
             this.txtTokskCd = Place(pnlKey, new Ctl_GcCdBox(), "txtTokskCd", 288, 6, 120);
             this.lblTokskNm = Place(pnlKey, new System.Windows.Forms.Label(), "lblTokskNm", 412, 6, 360);

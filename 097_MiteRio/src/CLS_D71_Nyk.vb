@@ -340,6 +340,7 @@ Public Class CLS_D71_Nyk
             End If
 
             If Insert_D72_NYUKN_BD(PI_HdStruct, PI_MntYmd, PO_ErrMsg) <> 0 Then Exit Try
+            If Insert_R11_URINYUKN(PI_HdStruct, PI_MntYmd, PO_ErrMsg) <> 0 Then Exit Try
 
             If blnTrans Then
                 If m_Com01.Commit() <> Com01Def.Com01Err.Ok Then
@@ -399,6 +400,7 @@ Public Class CLS_D71_Nyk
                 Exit Try
             End If
             If Insert_D72_NYUKN_BD(PI_HdStruct, PI_MntYmd, PO_ErrMsg) <> 0 Then Exit Try
+            If Delete_R11_URINYUKN(PI_HdStruct, PO_ErrMsg) <> 0 OrElse Insert_R11_URINYUKN(PI_HdStruct, PI_MntYmd, PO_ErrMsg) <> 0 Then Exit Try
 
             If blnTrans Then
                 If m_Com01.Commit() <> Com01Def.Com01Err.Ok Then
@@ -440,6 +442,7 @@ Public Class CLS_D71_Nyk
             If nRtn <> 0 Then Exit Try
             nRtn = -255
 
+            If Delete_R11_URINYUKN(PI_HdStruct, PO_ErrMsg) <> 0 Then Exit Try
             If m_Com01.RunSql("DELETE FROM D72_NYUKN_BD WHERE KAISYA_CD = @KAISYA_CD AND DATA_NO = @DATA_NO", 0, KeyParams(PI_HdStruct)) <> Com01Def.Com01Err.Ok _
                OrElse m_Com01.RunSql("DELETE FROM D71_NYUKN_HD WHERE KAISYA_CD = @KAISYA_CD AND DATA_NO = @DATA_NO", 0, KeyParams(PI_HdStruct)) <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "入金伝票の削除に失敗しました。" & vbCrLf & m_Com01.ErrorMessage
@@ -530,6 +533,41 @@ Public Class CLS_D71_Nyk
         If m_Com01.RunSql("UPDATE D71_NYUKN_HD SET TOTAL_KIN = @TOTAL_KIN WHERE KAISYA_CD = @KAISYA_CD AND DATA_NO = @DATA_NO", 0,
                           New SqlClient.SqlParameter() {P_("@TOTAL_KIN", total), P_("@KAISYA_CD", PI_HdStruct.KAISYA_CD), P_("@DATA_NO", PI_HdStruct.DATA_NO)}) <> Com01Def.Com01Err.Ok Then
             PO_ErrMsg = "入金ヘッダの合計金額の更新に失敗しました。" & vbCrLf & m_Com01.ErrorMessage
+            Return -255
+        End If
+        Return 0
+    End Function
+
+    ''' <summary>
+    ''' 得意先売上入金累計（R11_URINYUKN、伝票分類 6）に、この伝票の明細を伝区・課税区分・税率ごとに集計して書く。
+    ''' 金額は伝区の売掛符号（URIK_FUGO、入金は -1）を掛けて持ち、売掛符号 0 の伝区は書かない（売上の累計と同じ）。
+    ''' 入金の税は明細の税そのものなので、一括税（IKKATUZEI）にも同じ額を持つ。入金は登録すればすぐ計上（KEIJO_FL 1）。
+    ''' </summary>
+    Private Function Insert_R11_URINYUKN(ByRef PI_HdStruct As gtypNykHd, ByVal PI_MntYmd As String, ByRef PO_ErrMsg As String) As Integer
+        Dim sql As String = "INSERT INTO R11_URINYUKN (KAISYA_CD, SEQSK_CD, TOKSK_CD, GENBA_CD, SETL_YMD, MON_SIMYMD, DEN_YMD, JIGYOU_CD, DEN_BNR_CD, DATA_NO," &
+            " DENKU_CD, KAZEI_CD, ZEIRIT, ZEIOFF, ZEI, IKKATUZEI, KEIJO_FL, TRK_YMD, MNT_YMD, INPMAN)" &
+            " SELECT NH.KAISYA_CD, NH.SEQSK_CD, NH.TOKSK_CD, '', NH.SETL_YMD, NH.MON_SIMYMD, NH.DEN_YMD, NH.JIGYOU_CD, @DEN_BNR_CD, NH.DATA_NO," &
+            " NB.DENKU_CD, NB.KAZEI_CD, NB.ZEIRIT, SUM(NB.ZEIOFF) * DK.URIK_FUGO, SUM(NB.ZEI) * DK.URIK_FUGO, SUM(NB.ZEI) * DK.URIK_FUGO, 1, @MNT_YMD, @MNT_YMD, NH.INPMAN" &
+            " FROM D71_NYUKN_HD AS NH" &
+            " INNER JOIN D72_NYUKN_BD AS NB ON NB.KAISYA_CD = NH.KAISYA_CD AND NB.DATA_NO = NH.DATA_NO" &
+            " INNER JOIN C06_DENKU AS DK ON DK.KAISYA_CD = NB.KAISYA_CD AND DK.DENKU_CD = NB.DENKU_CD" &
+            " WHERE DK.URIK_FUGO <> 0 AND NH.KAISYA_CD = @KAISYA_CD AND NH.DATA_NO = @DATA_NO" &
+            " GROUP BY NH.KAISYA_CD, NH.SEQSK_CD, NH.TOKSK_CD, NH.SETL_YMD, NH.MON_SIMYMD, NH.DEN_YMD, NH.JIGYOU_CD, NH.DATA_NO, NH.INPMAN," &
+            " NB.DENKU_CD, NB.KAZEI_CD, NB.ZEIRIT, DK.URIK_FUGO"
+        If m_Com01.RunSql(sql, 0, New SqlClient.SqlParameter() {P_("@DEN_BNR_CD", C_DEN_BNR_CD), P_("@MNT_YMD", MntDate(PI_MntYmd)),
+                                                              P_("@KAISYA_CD", PI_HdStruct.KAISYA_CD), P_("@DATA_NO", PI_HdStruct.DATA_NO)}) <> Com01Def.Com01Err.Ok Then
+            PO_ErrMsg = "得意先売上入金累計の追加に失敗しました。" & vbCrLf & "(得意先売上入金累計　入金データNo[" & PI_HdStruct.DATA_NO & "])"
+            Return -255
+        End If
+        Return 0
+    End Function
+
+    ''' <summary>この入金伝票の得意先売上入金累計（伝票分類 6 の行）を消す</summary>
+    Private Function Delete_R11_URINYUKN(ByRef PI_HdStruct As gtypNykHd, ByRef PO_ErrMsg As String) As Integer
+        Dim p As SqlClient.SqlParameter() = KeyParams(PI_HdStruct)
+        If m_Com01.RunSql("DELETE FROM R11_URINYUKN WHERE KAISYA_CD = @KAISYA_CD AND DATA_NO = @DATA_NO AND DEN_BNR_CD = @DEN_BNR_CD", 0,
+                          New SqlClient.SqlParameter() {p(0), p(1), P_("@DEN_BNR_CD", C_DEN_BNR_CD)}) <> Com01Def.Com01Err.Ok Then
+            PO_ErrMsg = "得意先売上入金累計の更新に失敗しました。" & vbCrLf & "(得意先売上入金累計　入金データNo[" & PI_HdStruct.DATA_NO & "])"
             Return -255
         End If
         Return 0

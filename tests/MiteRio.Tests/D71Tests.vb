@@ -31,6 +31,8 @@ Public Class D71Tests
         FK01.gcnnMain.RunSql("DELETE FROM D72_NYUKN_BD WHERE KAISYA_CD = '0001' AND DATA_NO IN (SELECT DATA_NO FROM D71_NYUKN_HD WHERE KAISYA_CD = '0001' AND TOKSK_CD = '" & C_TOKSK & "')")
         FK01.gcnnMain.RunSql("DELETE FROM D71_NYUKN_HD WHERE KAISYA_CD = '0001' AND TOKSK_CD = '" & C_TOKSK & "'")
         FK01.gcnnMain.RunSql("DELETE FROM M32_TOKSK WHERE KAISYA_CD = '0001' AND TOKSK_CD = '" & C_TOKSK & "'")
+        FK01.gcnnMain.RunSql("DELETE FROM M63_SEQSK_ZAN WHERE KAISYA_CD = '0001' AND SEQSK_CD = '" & C_TOKSK & "'")
+        FK01.gcnnMain.RunSql("DELETE FROM R11_URINYUKN WHERE KAISYA_CD = '0001' AND DEN_BNR_CD = '6' AND (TOKSK_CD IN ('" & C_TOKSK & "', 'T71TEST') OR DATA_NO BETWEEN 997101 AND 997109)")
         FK01.gcnnMain.RunSql("DELETE FROM D82_SHA_BD WHERE KAISYA_CD = '0001' AND DATA_NO = 997190")
         FK01.gcnnMain.RunSql("DELETE FROM D81_SHA_HD WHERE KAISYA_CD = '0001' AND DATA_NO = 997190")
         FK01.gcnnMain.RunSql("DELETE FROM D72_NYUKN_BD WHERE KAISYA_CD = '0001' AND DATA_NO BETWEEN 997101 AND 997109")
@@ -217,6 +219,57 @@ Public Class D71Tests
             t = Slips()
             Assert.Equal(1, t.Rows.Count)
             Assert.NotEqual(denNo, CStr(t.Rows(0)("DEN_NO")))
+        End Using
+    End Sub
+
+    ''' <summary>得意先元帳（LU31）の請求先残高：期間の前日までの繰越残高（売上入金累計 R11 から）</summary>
+    Private Shared Function Lu31StartZan() As Decimal
+        MDL_LU31_Main.m_Joken.Initialize()
+        MDL_LU31_Main.m_Joken.KikanFr = "29991231"
+        MDL_LU31_Main.m_Joken.KikanTo = "29991231"
+        MDL_LU31_Main.m_Joken.SeqskCdFr = C_TOKSK
+        MDL_LU31_Main.m_Joken.SeqskCdTo = C_TOKSK
+        MDL_LU31_Main.m_Joken.TokJigyouCd = ""
+        MDL_LU31_Main.m_Joken.Jisya = MDL_LU31_001.JisyaSyuturyoku.Ari
+        MDL_LU31_Main.m_Joken.Taisyo = MDL_LU31_001.Taisyo.All
+        Dim ds As New DataSet
+        Dim msg As String = ""
+        Assert.True(MDL_LU31_001.GetZandaka_S(ds, msg) = 0, msg)
+        Return CDec(ds.Tables(0).Rows(0)("START_ZAN"))
+    End Function
+
+    <Fact>
+    Public Sub Form_receipt_reaches_the_customer_ledger_balance_and_follows_change_and_delete()
+        FK01.gcnnMain.RunSql("INSERT INTO M63_SEQSK_ZAN (KAISYA_CD, SEQSK_CD, ST_URZN_YMD, ST_URZN_KIN) VALUES ('0001', '" & C_TOKSK & "', '20000101', 100000)")
+        Using f = NewForm()
+            f.txtTokskCd.Text = C_TOKSK
+            f.SubKousinBtn()
+            f.spd1_Main.RowCount = 3
+            SetLine(f, 0, "610", 50000D)
+            SetLine(f, 1, "612", 8000D)
+            f.SubKousinBtn()
+            WaitMode(f, FRM_D71_001.MyMode.Add_1)
+            '入金は売掛を減らす（伝票分類 6、売掛符号 -1 で伝区ごと）
+            Dim r11 As DataTable = Query("SELECT DENKU_CD, ZEIOFF, KEIJO_FL FROM R11_URINYUKN WHERE KAISYA_CD = '0001' AND DEN_BNR_CD = '6' AND SEQSK_CD = '" & C_TOKSK & "' ORDER BY DENKU_CD")
+            Assert.Equal(New String() {"610:-50000:1", "612:-8000:1"}, r11.Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0)).Trim() & ":" & CDec(r(1)).ToString("0") & ":" & CInt(r(2))).ToArray())
+            Assert.Equal(42000D, Lu31StartZan())
+
+            '修正：2 行目を 800 に → 累計は書き直し
+            f.btnF8.PerformClick()
+            f.txtDenNo.Text = CStr(Slips().Rows(0)("DEN_NO"))
+            f.SubKousinBtn()
+            SetLine(f, 1, "612", 800D)
+            f.SubKousinBtn()
+            WaitMode(f, FRM_D71_001.MyMode.Edit_1)
+            Assert.Equal(49200D, Lu31StartZan())
+
+            '削除 → 累計も消える
+            f.btnF9.PerformClick()
+            f.txtDenNo.Text = CStr(Slips().Rows(0)("DEN_NO"))
+            f.SubKousinBtn()
+            f.SubKousinBtn()
+            WaitMode(f, FRM_D71_001.MyMode.Delete_1)
+            Assert.Equal(100000D, Lu31StartZan())
         End Using
     End Sub
 
