@@ -66,6 +66,19 @@ namespace MiteRio
             foreach (Control c in new Control[] { btnF9, btnF10, btnF11, lblF9, lblF10, lblF11 }) c.Visible = false;
             SubChangeMode(MyMode.Add_1);
             Load += FRM_D81_001_Load;
+            txtDenYmd.Validated += txtDenYmd_Validated;
+        }
+
+        /// <summary>伝票日付を変えたら締日を計算し直す（入金入力と同じ）</summary>
+        private void txtDenYmd_Validated(object sender, EventArgs e)
+        {
+            if (!txtDenYmd.Modified || (m_Mode != MyMode.Add_2 && m_Mode != MyMode.Edit_2)) return;
+            string sime = "";
+            if (FK01.FK01_CalcSimeYmd(txtDenYmd.Text.Trim(), ref m_Sirsk.SIME_TYPE, ref m_SimeYmdChkArgs.SIME_YMD, ref m_SimeYmdChkArgs.KET_MD, ref sime) == 0)
+            {
+                txtSimeYmd.Text = sime.Trim();
+            }
+            txtDenYmd.Modified = false;
         }
 
         private void FRM_D81_001_Load(object sender, EventArgs e)
@@ -190,7 +203,7 @@ namespace MiteRio
                 PO_Msg = "仕入先コードが存在しません。";
                 return 15;
             }
-            string denYmd = txtDenYmd.Text.Trim() == "" ? FK01.gcnnMain.GetSvrTime(true).Replace("/", "").Substring(0, 8) : Com06.Com06_DDto99(txtDenYmd.Text.Trim());
+            string denYmd = txtDenYmd.Text.Trim() == "" ? FK01.gcnnMain.GetSvrTime(true).Replace("/", "").Substring(0, 8) : txtDenYmd.Text.Trim();
             HensuuClear_On_DataInput();
             m_ShaNew.Initialize();
             m_ShaNew.DEN_YMD = denYmd;
@@ -202,6 +215,10 @@ namespace MiteRio
             m_Tanto.BUKA_CD = FK01.gstrInpBuka ?? "";
             m_Tanto.JIGYOU_CD = FK01.gstrInpJigyou ?? "";
             txtDenYmd.Text = denYmd;
+            // 締日は伝票日付と仕入先の締め（締区分・締日）から出す（入金入力が得意先から出すのと同じ）
+            string sime = "";
+            FK01.FK01_CalcSimeYmd(denYmd, ref m_Sirsk.SIME_TYPE, ref m_SimeYmdChkArgs.SIME_YMD, ref m_SimeYmdChkArgs.KET_MD, ref sime);
+            txtSimeYmd.Text = sime.Trim();
             txtTanCd.Text = m_Tanto.TAN_CD;
             lblSirskNm.Text = (m_Sirsk.NM1 + " " + m_Sirsk.NM2).Trim();
             lblTegataSite.Text = Conversions.ToString(m_Sirsk.TEGATA_SITE) + "日";
@@ -278,8 +295,8 @@ namespace MiteRio
                 PO_Msg = "仕入先コードを入力して下さい。";
                 return 1;
             }
-            if (txtDenYmd.Text.Trim() != "") m_ShaNew.DEN_YMD = Com06.Com06_DDto99(txtDenYmd.Text.Trim());
-            if (m_ShaNew.SIME_YMD == "" && txtSimeYmd.Text.Trim() != "") m_ShaNew.SIME_YMD = Com06.Com06_DDto99(txtSimeYmd.Text.Trim());
+            if (txtDenYmd.Text.Trim() != "") m_ShaNew.DEN_YMD = txtDenYmd.Text.Trim();
+            if (txtSimeYmd.Text.Trim() != "") m_ShaNew.SIME_YMD = Com06.Com06_DDto99(txtSimeYmd.Text.Trim());
             if (m_ShaNew.SIME_YMD == "") m_ShaNew.SIME_YMD = m_ShaNew.DEN_YMD;
             string monSim = "";
             if (FK01.FK01_CalcMonSimYmd(m_ShaNew.DEN_YMD, ref monSim) == 0) m_ShaNew.MON_SIMYMD = monSim;
@@ -479,6 +496,10 @@ namespace MiteRio
             int rtn = cls.GetOneSirsk(PI_SirskCd, ref msg, ref PI_SiyoKbn);
             if (rtn != 0) return rtn;
             m_Sirsk = cls.myData;
+            // 締日の計算に渡す仕入先の締日（1～3、2桁）。決済月日は持たない
+            m_SimeYmdChkArgs.SIME_YMD = new[] { "", Conversions.ToString(m_Sirsk.SIME_YMD1).PadLeft(2, '0'),
+                Conversions.ToString(m_Sirsk.SIME_YMD2).PadLeft(2, '0'), Conversions.ToString(m_Sirsk.SIME_YMD3).PadLeft(2, '0') };
+            m_SimeYmdChkArgs.KET_MD = new string[2];
             return 0;
         }
 

@@ -363,6 +363,7 @@ Public Class CLS_D81_Sha
                     If Insert_D82_SHA_BD(PI_HdStruct, bd, lineNo, PI_MntYmd, PO_ErrMsg) <> 0 Then Exit Try
                 Next
             End If
+            If Insert_R21_SIRSHA(PI_HdStruct, PI_MntYmd, PO_ErrMsg) <> 0 Then Exit Try
 
             If blnTrans Then
                 If m_Com01.Commit() <> Com01Def.Com01Err.Ok Then
@@ -442,7 +443,9 @@ Public Class CLS_D81_Sha
                 Exit Try
             End If
 
-            If m_Com01.RunSql("DELETE FROM D82_SHA_BD WHERE KAISYA_CD = @KAISYA_CD AND DATA_NO = @DATA_NO", 0, keyP()) <> Com01Def.Com01Err.Ok _
+            If m_Com01.RunSql("DELETE FROM R21_SIRSHA WHERE KAISYA_CD = @KAISYA_CD AND DATA_NO = @DATA_NO AND DEN_BNR_CD = @DEN_BNR_CD", 0,
+                              New SqlClient.SqlParameter() {P_("@KAISYA_CD", FK01.gstrKaiCd), P_("@DATA_NO", wDataNo), P_("@DEN_BNR_CD", C_DEN_BNR_CD)}) <> Com01Def.Com01Err.Ok _
+               OrElse m_Com01.RunSql("DELETE FROM D82_SHA_BD WHERE KAISYA_CD = @KAISYA_CD AND DATA_NO = @DATA_NO", 0, keyP()) <> Com01Def.Com01Err.Ok _
                OrElse m_Com01.RunSql("DELETE FROM D81_SHA_HD WHERE KAISYA_CD = @KAISYA_CD AND DATA_NO = @DATA_NO", 0, keyP()) <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "支払伝票の削除に失敗しました。" & vbCrLf & m_Com01.ErrorMessage
                 Exit Try
@@ -463,6 +466,34 @@ Public Class CLS_D81_Sha
             If blnTrans Then m_Com01.RollBack()
         End Try
         Return nRtn
+    End Function
+
+    ''' <summary>
+    ''' 仕入先仕入支払累計（R21_SIRSHA、伝票分類 3）に、この伝票の明細を伝区・課税区分・税率ごとに集計して書く。
+    ''' 金額は伝区の買掛符号（KAIK_FUGO、支払は -1）を掛けて持ち、買掛符号 0 の伝区は書かない（仕入の累計と同じ）。
+    ''' 買掛（KAIK_）と未払（MIHA_）は明細の買掛分・未払分をそのまま持つ。支払の税は明細の税そのものなので、
+    ''' 一括税（IKKATUZEI）にも同じ額を持つ。支払は登録すればすぐ計上（KEIJO_FL 1）。
+    ''' </summary>
+    Private Function Insert_R21_SIRSHA(ByRef PI_HdStruct As gtypShaHd, ByVal PI_MntYmd As String, ByRef PO_ErrMsg As String) As Integer
+        Dim sql As String = "INSERT INTO R21_SIRSHA (KAISYA_CD, SIHSK_CD, SIRSK_CD, SETL_YMD, MON_SIMYMD, DEN_YMD, JIGYOU_CD, DEN_BNR_CD, DATA_NO," &
+            " DENKU_CD, KAZEI_CD, ZEIRIT, ZEIOFF, ZEI, IKKATUZEI, KAIK_ZEIOFF, KAIK_ZEI, KAIK_IKKATUZEI, MIHA_ZEIOFF, MIHA_ZEI, MIHA_IKKATUZEI," &
+            " KEIJO_FL, TRK_YMD, MNT_YMD, INPMAN)" &
+            " SELECT SH.KAISYA_CD, SH.SIHSK_CD, SH.SIRSK_CD, SH.SETL_YMD, SH.MON_SIMYMD, SH.DEN_YMD, SH.JIGYOU_CD, @DEN_BNR_CD, SH.DATA_NO," &
+            " SB.DENKU_CD, SB.KAZEI_CD, SB.ZEIRIT, SUM(SB.ZEIOFF) * DK.KAIK_FUGO, SUM(SB.ZEI) * DK.KAIK_FUGO, SUM(SB.ZEI) * DK.KAIK_FUGO," &
+            " SUM(SB.KAIK_ZEIOFF) * DK.KAIK_FUGO, SUM(SB.KAIK_ZEI) * DK.KAIK_FUGO, SUM(SB.KAIK_ZEI) * DK.KAIK_FUGO," &
+            " SUM(SB.MIHA_ZEIOFF) * DK.KAIK_FUGO, SUM(SB.MIHA_ZEI) * DK.KAIK_FUGO, SUM(SB.MIHA_ZEI) * DK.KAIK_FUGO, 1, @MNT_YMD, @MNT_YMD, SH.INPMAN" &
+            " FROM D81_SHA_HD AS SH" &
+            " INNER JOIN D82_SHA_BD AS SB ON SB.KAISYA_CD = SH.KAISYA_CD AND SB.DATA_NO = SH.DATA_NO" &
+            " INNER JOIN C06_DENKU AS DK ON DK.KAISYA_CD = SB.KAISYA_CD AND DK.DENKU_CD = SB.DENKU_CD" &
+            " WHERE DK.KAIK_FUGO <> 0 AND SH.KAISYA_CD = @KAISYA_CD AND SH.DATA_NO = @DATA_NO" &
+            " GROUP BY SH.KAISYA_CD, SH.SIHSK_CD, SH.SIRSK_CD, SH.SETL_YMD, SH.MON_SIMYMD, SH.DEN_YMD, SH.JIGYOU_CD, SH.DATA_NO, SH.INPMAN," &
+            " SB.DENKU_CD, SB.KAZEI_CD, SB.ZEIRIT, DK.KAIK_FUGO"
+        If m_Com01.RunSql(sql, 0, New SqlClient.SqlParameter() {P_("@DEN_BNR_CD", C_DEN_BNR_CD), P_("@MNT_YMD", CDate(PI_MntYmd)),
+                                                              P_("@KAISYA_CD", PI_HdStruct.KAISYA_CD), P_("@DATA_NO", PI_HdStruct.DATA_NO)}) <> Com01Def.Com01Err.Ok Then
+            PO_ErrMsg = "仕入先仕入支払累計の追加に失敗しました。" & vbCrLf & "(仕入先仕入支払累計　支払データNo[" & PI_HdStruct.DATA_NO & "])"
+            Return -255
+        End If
+        Return 0
     End Function
 
     Private Shared Function P_(ByVal PI_Name As String, ByVal PI_Val As Object) As SqlClient.SqlParameter

@@ -28,6 +28,8 @@ Public Class D81Tests
         FK01.gcnnMain.RunSql("DELETE FROM D82_SHA_BD WHERE KAISYA_CD = '0001' AND DATA_NO IN (SELECT DATA_NO FROM D81_SHA_HD WHERE KAISYA_CD = '0001' AND SIRSK_CD = 'T81TEST')")
         FK01.gcnnMain.RunSql("DELETE FROM D81_SHA_HD WHERE KAISYA_CD = '0001' AND SIRSK_CD = 'T81TEST'")
         FK01.gcnnMain.RunSql("DELETE FROM M42_SIRSK WHERE KAISYA_CD = '0001' AND SIRSK_CD = 'T81TEST'")
+        FK01.gcnnMain.RunSql("DELETE FROM M64_SIHSK_ZAN WHERE KAISYA_CD = '0001' AND SIHSK_CD = 'T81TEST'")
+        FK01.gcnnMain.RunSql("DELETE FROM R21_SIRSHA WHERE KAISYA_CD = '0001' AND DEN_BNR_CD = '3' AND SIRSK_CD = 'T81TEST'")
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -94,6 +96,66 @@ Public Class D81Tests
         Assert.Equal(1, Count("SELECT COUNT(*) FROM D81_SHA_HD WHERE KAISYA_CD = '0001' AND SIRSK_CD = 'T81TEST' AND DEN_YMD = '20261205'"))
         Assert.Equal(12500, Count("SELECT SUM(B.KIN) FROM D82_SHA_BD B INNER JOIN D81_SHA_HD H ON H.KAISYA_CD = B.KAISYA_CD AND H.DATA_NO = B.DATA_NO WHERE H.SIRSK_CD = 'T81TEST'"))
     End Sub
+
+    ''' <summary>仕入先元帳（LS31）の支払先残高：期間の前日までの繰越残高（仕入支払累計 R21 から）</summary>
+    Private Shared Function Ls31StartZan() As Decimal
+        MDL_LS31_Main.m_Joken.Initialize()
+        MDL_LS31_Main.m_Joken.KikanFr = "29991231"
+        MDL_LS31_Main.m_Joken.KikanTo = "29991231"
+        MDL_LS31_Main.m_Joken.SihskCdFr = "T81TEST"
+        MDL_LS31_Main.m_Joken.SihskCdTo = "T81TEST"
+        MDL_LS31_Main.m_Joken.SirJigyouCd = ""
+        MDL_LS31_Main.m_Joken.Jisya = MDL_LS31_001.JisyaSyuturyoku.Ari
+        Dim ds As New DataSet
+        Dim msg As String = ""
+        Assert.True(MDL_LS31_001.GetZandaka_S(ds, msg) = 0, msg)
+        Return CDec(ds.Tables(0).Rows(0)("START_ZAN"))
+    End Function
+
+    <Fact>
+    Public Sub Form_payment_takes_the_supplier_closing_day_reaches_the_supplier_ledger_balance_and_follows_change_and_delete()
+        '月末締めの仕入先、支払先残高 100,000
+        FK01.gcnnMain.RunSql("UPDATE M42_SIRSK SET SIME_TYPE = 0, SIME_YMD1 = 99 WHERE KAISYA_CD = '0001' AND SIRSK_CD = 'T81TEST'")
+        FK01.gcnnMain.RunSql("INSERT INTO M64_SIHSK_ZAN (KAISYA_CD, SIHSK_CD, ST_KAZN_YMD, ST_KAZN_KIN) VALUES ('0001', 'T81TEST', '20000101', 100000)")
+        Dim msg As String = ""
+        Using f = NewForm()
+            f.txtSirskCd.Text = "T81TEST"
+            f.txtDenYmd.Text = "20261214"
+            Assert.True(f.StartAdd(msg) = 0, msg)
+            Assert.Equal("20261231", f.txtSimeYmd.Text)
+            f.spd1_Main.Rows.Add("310", "30000", "0", "", "", "", "", "", "")
+            f.spd1_Main.Rows.Add("311", "660", "0", "", "", "", "", "", "")
+            Assert.True(f.Touroku(msg) = 0, msg)
+        End Using
+        Assert.Equal("20261299", CStr(Query("SELECT SIME_YMD FROM D81_SHA_HD WHERE KAISYA_CD = '0001' AND SIRSK_CD = 'T81TEST'").Rows(0)(0)))
+        '支払は買掛を減らす（伝票分類 3、買掛符号 -1 で伝区ごと）
+        Assert.Equal(2, Count("SELECT COUNT(*) FROM R21_SIRSHA WHERE KAISYA_CD = '0001' AND DEN_BNR_CD = '3' AND SIHSK_CD = 'T81TEST' AND KEIJO_FL = 1"))
+        Assert.Equal(69340D, Ls31StartZan())
+        Dim denNo As String = CStr(Query("SELECT DEN_NO FROM D81_SHA_HD WHERE KAISYA_CD = '0001' AND SIRSK_CD = 'T81TEST'").Rows(0)(0))
+
+        '修正：2 行目を 1,000 に → 累計は書き直し
+        Using f = NewForm()
+            f.txtDenNo.Text = denNo
+            f.btnF6.PerformClick()
+            f.spd1_Main.Rows(1).Cells("KIN").Value = "1000"
+            Assert.True(f.Touroku(msg) = 0, msg)
+        End Using
+        Assert.Equal(69000D, Ls31StartZan())
+
+        '削除 → 累計も消える
+        Using f = NewForm()
+            f.txtDenNo.Text = denNo
+            f.btnF7.PerformClick()
+            Assert.True(f.Touroku(msg) = 0, msg)
+        End Using
+        Assert.Equal(100000D, Ls31StartZan())
+    End Sub
+
+    Private Shared Function Query(ByVal PI_Sql As String) As DataTable
+        Dim ds As New DataSet
+        FK01.gcnnMain.ExecuteAdapter(PI_Sql, ds, "")
+        Return ds.Tables(0)
+    End Function
 
     <Fact>
     Public Sub Register_refuses_a_slip_without_supplier()
