@@ -143,6 +143,7 @@ Public Class D61Tests
         Assert.Single(lst)
         '未着手の伝票は、使用部品2行を有効在庫から引き、完成品1行を有効在庫に足す
         Assert.Equal(3, Count("R32_YUKO_SOUKO_HIN", slip.DATA_NO))
+        Assert.Equal(New Decimal() {94D, 100D, 2D}, Stock("R32_YUKO_SOUKO_HIN"))
 
         '削除は読み込んだ伝票(m_PrdOld)を渡す
         got.KousinSiji = CLS_D61_Prd.enmKouSiji.Del
@@ -285,6 +286,43 @@ Public Class D61Tests
             f.GetType().GetField("m_PrdOld", C_FLAGS).SetValue(f, old)
             Assert.Equal("Ok ", Kousin(f, "DataDelete", False))
             Assert.Equal(0, Query("SELECT DATA_NO FROM D61_PRD_HD WHERE KAISYA_CD = '0001' AND DATA_NO = " & dataNo).Rows.Count)
+        End Using
+    End Sub
+
+    ''' <summary>倉庫 C_SOUKO の在庫数(部品1、部品2、完成品の順)</summary>
+    Private Shared Function Stock(ByVal PI_Table As String) As Decimal()
+        Return New String() {C_BUHIN, C_BUHIN2, C_KANSEI}.Select(Function(h) CDec(Query("SELECT ISNULL(SUM(SUR), 0) FROM " & PI_Table & " WHERE KAISYA_CD = '0001' AND SOUKO_CD = '" & C_SOUKO & "' AND HIN_CD = '" & h & "'").Rows(0)(0))).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub A_finished_production_takes_its_parts_off_the_stock_and_a_change_or_delete_puts_them_back()
+        Using f As New FRM_D61_001()
+            f.Show()
+            CType(FieldOf(f, "txtKanseihinCd"), Ctl_GcColorText).Text = C_KANSEI
+            CallForm(f, "SubModeAdd_2")
+            CType(FieldOf(f, "radPrdState_Finish"), RadioButton).Checked = True   '状況: 完成
+            For Each ymd As String In {"txtYoteiYmd", "txtStartYmd", "txtEndYmd"}
+                CType(FieldOf(f, ymd), Control).Text = C_DEN_YMD
+            Next
+            CType(FieldOf(f, "txtSoukoCd"), Control).Text = C_SOUKO
+            SetCellStr(f, 0, 5, C_SOUKO)   'fldId.Z_SOUKO_CD
+            SetCellStr(f, 4, 5, C_SOUKO)
+            Assert.Equal("Ok ", Kousin(f, "DataInsert", True))
+            '完成品 1 個 = 部品1 × 2、部品2 × 3 を在庫から引き、完成品 1 個を足す
+            Assert.Equal(New Decimal() {98D, 97D, 1D}, Stock("R31_SOUKO_HIN"))
+
+            Dim denNo As String = CStr(Query("SELECT DEN_NO FROM D61_PRD_HD WHERE KAISYA_CD = '0001' AND KANSEIHIN_CD = '" & C_KANSEI & "'").Rows(0)(0))
+            OpenSlip(f, denNo, "Edit_1", "Edit_2")
+            SetCell(f, 4, 13, 5D)   'fldId.Z_INSU: 部品2 を 5 個使用に
+            Assert.Equal("Ok ", Kousin(f, "DataUpdate", True))
+            Assert.Equal(New Decimal() {98D, 95D, 1D}, Stock("R31_SOUKO_HIN"))
+
+            OpenSlip(f, denNo, "Delete_1", "Delete_2")
+            Dim old As ValueType = CType(FieldOf(f, "m_PrdOld"), ValueType)
+            old.GetType().GetField("KousinSiji").SetValue(old, CLS_D61_Prd.enmKouSiji.Del)
+            f.GetType().GetField("m_PrdOld", C_FLAGS).SetValue(f, old)
+            Assert.Equal("Ok ", Kousin(f, "DataDelete", False))
+            Assert.Equal(New Decimal() {100D, 100D, 0D}, Stock("R31_SOUKO_HIN"))
         End Using
     End Sub
 

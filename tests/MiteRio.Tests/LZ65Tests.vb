@@ -80,4 +80,12 @@ Public Class LZ65Tests
         Assert.True(ProcessingReportData.GetData(MDL_LZ65_Main.m_curJoken, ds, msg) = 0, msg)
         Assert.Equal(0, ds.Tables(0).Rows.Count)
     End Sub
+    <Fact>
+    Public Sub The_slip_kind_filter_offers_the_processing_kinds()
+        '伝区の絞り込みは加工(伝票分類 K)の使用中の伝区: 材料(K12)・製品(K13)・戻り(K14)
+        Using f As New ProcessingDetailForm
+            f.Show()
+            Assert.Equal(New String() {"材料", "製品", "戻り"}, f.chkLstDenku.Items.Cast(Of Object).Select(Function(o) CStr(o)).ToArray())
+        End Using
+    End Sub
 End Class
