@@ -281,7 +281,7 @@ Partial Public Class FRM_LU03_001
             SubSetExportCol_Pivt()
 
             'SubF12実行
-            frmF12 = New FRM_FK12_001("LU06", "見積明細表")
+            frmF12 = New FRM_FK12_001("LU03", "見積明細表")
 
             ' F9 shows as in use only while the dialog is open. Finally sets it back to usable on
             ' every exit path, including a cancelled dialog.

@@ -29,6 +29,7 @@ Public Class LU03Tests
         FK01.gcnnMain.RunSql("DELETE FROM C06_DENKU WHERE KAISYA_CD = '0001' AND DENKU_CD = 'Z03'")
         FK01.gcnnMain.RunSql("DELETE FROM M32_TOKSK WHERE KAISYA_CD = '0001' AND TOKSK_CD = 'LU03TOK'")
         FK01.gcnnMain.RunSql("DELETE FROM C15_UNYO WHERE KAISYA_CD = '0001' AND PG_ID = 'LU03' AND TAN_CD = '' AND UNYO_KEY LIKE 'Joken%'")
+        FK01.gcnnMain.RunSql("DELETE FROM C15_UNYO WHERE KAISYA_CD = '0001' AND PG_ID = 'LU03' AND UNYO_KEY LIKE 'Exp_%'")
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -120,6 +121,53 @@ Public Class LU03Tests
     Public Sub SetDefaultJoken_rejects_an_unknown_report_name()
         Dim j As New EstimateDetailReport.Joken, msg As String = ""
         Assert.True(EstimateDetailReport.SetDefaultJoken(j, "存在しない条件", msg) < 0)
+    End Sub
+
+    <Fact>
+    Public Sub F9_exports_the_lines_up_to_the_macro_book_and_keeps_its_settings_apart_from_LU06()
+        Dim keep As String() = {FK01.gstrMyTmpDirNm, FK01.gstrXlsDirNm}
+        Dim outFile As String = IO.Path.Combine(ProgramRunner.RootDir, "Temp", "LU03Test.xlsx")
+        Dim msgs As New List(Of String)
+        '出力ダイアログは出力ファイルを指定して「出力」、最後のメッセージは読んで閉じる
+        Dim tm As New Timer With {.Interval = 100}
+        AddHandler tm.Tick, Sub()
+                                For Each fm As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                    If TypeOf fm Is FRM_FK12_001 AndAlso fm.Visible Then
+                                        CType(fm, FRM_FK12_001).txtFileNm.Text = outFile
+                                        CType(fm, FRM_FK12_001).btnOK.PerformClick()
+                                    ElseIf fm.GetType().Name = "MessageBoxForm" AndAlso fm.Visible Then
+                                        msgs.Add(CStr(fm.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(fm)))
+                                        fm.Close()
+                                    End If
+                                Next
+                            End Sub
+        Dim msg As String = ""
+        Assert.True(FK01.FK01_GetUnyoInfoComm(msg) = 0, msg)   '起動時と同じ運用設定(出力項目の名前に使う)
+        Try
+            FK01.gstrMyTmpDirNm = IO.Path.Combine(ProgramRunner.RootDir, "Temp")
+            FK01.gstrXlsDirNm = IO.Path.Combine(ProgramRunner.RootDir, "Xls")
+            Using f As New FRM_LU03_001
+                f.Show()
+                f.txtDenYmdFr.Text = "20240510"
+                f.txtDenYmdTo.Text = "20240511"
+                MDL_LU03_Main.m_curJoken.TokskCd = "LU03TOK"
+                tm.Start()
+                f.GetType().GetMethod("SubF9Syori", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, Nothing)
+            End Using
+        Finally
+            tm.Stop()
+            FK01.gstrMyTmpDirNm = keep(0) : FK01.gstrXlsDirNm = keep(1)
+        End Try
+        'データは書き出され、Excel のマクロブックが無いところでプログラム自身のメッセージで止まる
+        Assert.Equal(1, msgs.Count)
+        Assert.Contains("FkHb_ListFmtMeisai.xlsm", msgs(0))
+        Dim data As String = IO.File.ReadAllText(IO.Path.Combine(ProgramRunner.RootDir, "Temp", "wk_見積明細表ExpData.txt"))
+        Assert.Contains("T03A", data)
+        Assert.Contains("T03B", data)
+        '出力ファイルは見積明細表(LU03)の設定として残り、受注明細表(LU06)の設定にはならない
+        Dim ds As DataSet = Nothing
+        FK01.gcnnMain.ExecuteAdapter("SELECT PG_ID FROM C15_UNYO WHERE KAISYA_CD = '0001' AND UNYO_KEY = 'Exp_Edit_ZenkaiFile' AND UNYO_VAL = '" & outFile & "'", ds, "")
+        Assert.Equal(New String() {"LU03"}, ds.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0)).Trim).ToArray())
     End Sub
 
 End Class
