@@ -194,4 +194,71 @@ Public Class D53Tests
         End Using
         Assert.Equal(hd.KENSYU_DATA_NO, FK03Ken.m_SansyoInfo.SelLst(0).KENSYU_DATA_NO)
     End Sub
+    Private Shared Iterator Function Inside(ByVal PI_Ctl As Control) As IEnumerable(Of Control)
+        For Each c As Control In PI_Ctl.Controls
+            Yield c
+            For Each cc As Control In Inside(c)
+                Yield cc
+            Next
+        Next
+    End Function
+
+    <Fact>
+    Public Sub A_registered_slip_with_the_report_box_ticked_prints_on_the_default_printer_on_a_fresh_layout()
+        '得意先は検収報告書を出す、商品は納品書に載せる(マスタの設定)
+        FK01.gcnnMain.RunSql("UPDATE M32_TOKSK SET KENSYU_PRN_FL = 1 WHERE KAISYA_CD = '0001' AND TOKSK_CD = '" & C_TOK & "'")
+        FK01.gcnnMain.RunSql("UPDATE M52_HIN SET NOUHIN_PRIN_FL = 1 WHERE KAISYA_CD = '0001' AND HIN_CD IN ('TD53HINA', 'TD53HINB')")
+        Dim cls As New CLS_D53_Kensyu(FK01.gcnnMain)
+        Dim hd As New CLS_D53_Kensyu.gtypKensyuHd
+        hd.Initialize()
+        hd.KAISYA_CD = "0001" : hd.TOKSK_CD = C_TOK : hd.GENBA_CD = C_GEN : hd.SOUKO_CD = "TD53"
+        hd.HENK_YMD = m_Ymd : hd.KENSYU_YMD = m_Ymd : hd.TAN_CD = "9999"
+        For i As Integer = 1 To 2
+            Dim bd As New CLS_D53_Kensyu.gtypKensyuBd
+            bd.Initialize()
+            bd.KENSYU_MEI_SEQ = i : bd.HIN_CD = If(i = 1, "TD53HINA", "TD53HINB") : bd.HIN_NM1 = If(i = 1, "テスト品A", "テスト品B") : bd.SUR = i
+            bd.KousinSiji = CLS_D53_Kensyu.enmKouSiji.Add
+            hd.Bd.Add(bd)
+        Next
+        Dim msg As String = "", wrn As String = ""
+        Dim noUri As New List(Of CLS_D11_Uri.gtypUriHd)
+        Assert.True(cls.InsertOneDenpyo(hd, noUri, noUri, New List(Of CLS_D13_Henk.gtypHenkyak), Format(Now, "yyyy/MM/dd HH:mm:ss"), True, msg, wrn) = 0, msg)
+
+        '新しい端末: 検収報告書(DL15)の設定がまだない
+        Dim keep As String() = {FK01.gstrMyPgIniFullPath, FK01.gstrXlsDirNm, FK01.gstrMyTmpDirNm}
+        Dim printDir As String = IO.Path.Combine(ProgramRunner.RootDir, "Print")
+        Dim before As Integer = If(IO.Directory.Exists(printDir), IO.Directory.GetFiles(printDir).Length, 0)
+        '既定のプレビューで、利用者と同じく「印刷」を押して閉じる
+        Dim tm As New Timer With {.Interval = 200}
+        AddHandler tm.Tick, Sub()
+                                For Each fm As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                    If TypeOf fm Is FRM_COM01_Preview AndAlso fm.Visible Then
+                                        tm.Stop()
+                                        Inside(fm).OfType(Of ToolStrip)().First().Items.Cast(Of ToolStripItem).First(Function(it) it.Text = "印刷").PerformClick()
+                                        fm.Close()
+                                    End If
+                                Next
+                            End Sub
+        Try
+            FK01.gstrMyPgIniFullPath = IO.Path.Combine(ProgramRunner.RootDir, "Temp", "D53Test.ini")
+            If IO.File.Exists(FK01.gstrMyPgIniFullPath) Then IO.File.Delete(FK01.gstrMyPgIniFullPath)
+            FK01.gstrXlsDirNm = IO.Path.Combine(ProgramRunner.RootDir, "Xls")
+            FK01.gstrMyTmpDirNm = IO.Path.Combine(ProgramRunner.RootDir, "Temp")
+            tm.Start()
+            '登録後の即時発行(Sokuden_Kensyu_NoWait)と同じ呼び方
+            Assert.True(MDL_DL15_001.PrintJikko_DL15(Nothing, hd.KENSYU_DATA_NO, False, msg) = 0, msg)
+        Finally
+            tm.Stop()
+            FK01.gstrMyPgIniFullPath = keep(0) : FK01.gstrXlsDirNm = keep(1) : FK01.gstrMyTmpDirNm = keep(2)
+        End Try
+        '印刷済みになり、既定のプリンタ(スタンドイン)に 1 件出る
+        Dim ds As DataSet = Nothing
+        FK01.gcnnMain.ExecuteAdapter("SELECT DENHA_FL FROM D53_KENSYU_HD WHERE KAISYA_CD = '0001' AND KENSYU_DATA_NO = " & hd.KENSYU_DATA_NO, ds, "")
+        Assert.Equal(1, CInt(ds.Tables(0).Rows(0)(0)))
+        Dim limit As Date = Now.AddSeconds(30)
+        While (Not IO.Directory.Exists(printDir) OrElse IO.Directory.GetFiles(printDir).Length = before) AndAlso Now < limit
+            Threading.Thread.Sleep(200)
+        End While
+        Assert.Equal(before + 1, IO.Directory.GetFiles(printDir).Length)
+    End Sub
 End Class
