@@ -55,19 +55,12 @@ Public Class LS34Tests
 
     '----- 元帳の表示（F5）：支払先 2 件、期間 2098/02 -----
 
-    Private m_Kaik114 As Integer = -99
-
     ''' <summary>
     ''' 支払先 TS34A（未払残 10,000、期間前の未払仕入 2,200）と TS34B（未払残 5,000）。期間内に、TS34A は未払仕入 2 行
     ''' （3,000+300、1,000+100）と支払 8,000（うち未払 3,000）、TS34B は未払仕入 1,000+100 と支払 1,100（全額未払）。
     ''' 仕入は伝票と仕入支払累計（仕入の登録が書く行）を置き、支払は支払伝票のクラスで登録する。
     ''' </summary>
     Private Sub SeedLedger()
-        Dim ds As New DataSet
-        FK01.gcnnMain.ExecuteAdapter("SELECT KAIK_FUGO FROM C06_DENKU WHERE KAISYA_CD = '0001' AND DENKU_CD = '114'", ds, "")
-        m_Kaik114 = CInt(ds.Tables(0).Rows(0)(0))
-        '仕入経費(未払)は買掛符号 1 で累計に載る（仕入の累計 CLS_D31_Sir.Insert_R21_SIRSHA と FK20.GetMiharaiZanGak が読む符号）
-        FK01.gcnnMain.RunSql("UPDATE C06_DENKU SET KAIK_FUGO = 1 WHERE KAISYA_CD = '0001' AND DENKU_CD = '114'")
         FK01.gcnnMain.RunSql("INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_NM1, SIRSK_RM, SIHSK_CD, TAX_PROC_FL, SIYO_KBN) VALUES " &
                              "('0001', 'TS34A', N'未払テストA', N'未払テストA', 'TS34A', 1, 1), ('0001', 'TS34B', N'未払テストB', N'未払テストB', 'TS34B', 1, 1)")
         FK01.gcnnMain.RunSql("INSERT INTO M64_SIHSK_ZAN (KAISYA_CD, SIHSK_CD, ST_KAZN_YMD, ST_KAZN_KIN, ST_MIZN_KIN) VALUES " &
@@ -106,7 +99,6 @@ Public Class LS34Tests
         FK01.gcnnMain.RunSql("DELETE FROM D31_SIR_HD WHERE KAISYA_CD = '0001' AND DATA_NO BETWEEN 993401 AND 993403")
         FK01.gcnnMain.RunSql("DELETE FROM M64_SIHSK_ZAN WHERE KAISYA_CD = '0001' AND SIHSK_CD IN ('TS34A', 'TS34B')")
         FK01.gcnnMain.RunSql("DELETE FROM M42_SIRSK WHERE KAISYA_CD = '0001' AND SIRSK_CD IN ('TS34A', 'TS34B')")
-        If m_Kaik114 <> -99 Then FK01.gcnnMain.RunSql("UPDATE C06_DENKU SET KAIK_FUGO = " & m_Kaik114 & " WHERE KAISYA_CD = '0001' AND DENKU_CD = '114'")
     End Sub
 
     Private Shared Function NewForm() As FRM_LS34_001
