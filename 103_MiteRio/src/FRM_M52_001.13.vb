@@ -498,7 +498,36 @@ Partial Public Class FRM_M52_001
                         cboHinSyuCdPrd.ModifiedChanged, txtBikou2.ModifiedChanged, _
                         txtBikou3.ModifiedChanged, txtSunpou_1_Tani.ModifiedChanged, _
                         txtSunpou_2_Tani.ModifiedChanged, txtSunpou_3_Tani.ModifiedChanged, _
-                        txtSunpou_4_Tani.ModifiedChanged, chkKanseihinFl.CheckedChanged
+                        txtSunpou_4_Tani.ModifiedChanged, chkKanseihinFl.CheckedChanged, _
+                        txtNm1.ModifiedChanged, txtNm2.ModifiedChanged, txtKm.ModifiedChanged, txtRm.ModifiedChanged, _
+                        txtSunpou1.ModifiedChanged, txtSunpou2.ModifiedChanged, txtSunpou3.ModifiedChanged, txtSunpou4.ModifiedChanged, _
+                        cboSurTaniNm.ModifiedChanged, cboJigyou.ModifiedChanged, txtKousyuCd.ModifiedChanged, txtKeijouCd.ModifiedChanged, _
+                        txtHinBnrCd1.ModifiedChanged, txtHinBnrCd2.ModifiedChanged, txtHinBnrCd3.ModifiedChanged, _
+                        txtHinBnrCd4.ModifiedChanged, txtHinBnrCd5.ModifiedChanged, txtHinBnrCd6.ModifiedChanged, _
+                        cboKazeiUricd.ModifiedChanged, cboKazeiSircd.ModifiedChanged, cboHinSyuCdHtu.ModifiedChanged, _
+                        cboHinSyuCdSir.ModifiedChanged, cboHinSyuCdJyu.ModifiedChanged, cboHinSyuCdUri.ModifiedChanged, _
+                        cboHinSyuCdNsk.ModifiedChanged, txtHinKbn1.ModifiedChanged, txtHinKbn2.ModifiedChanged, _
+                        txtHinKbn3.ModifiedChanged, txtHinKbn4.ModifiedChanged, txtHinKbn5.ModifiedChanged, _
+                        txtTaniJur.ModifiedChanged, txtLeadTime.ModifiedChanged, cboSurKanriKbn.ModifiedChanged, _
+                        cboTankaKbn.ModifiedChanged, cboGTankaKbn.ModifiedChanged, cboKngHsuFl.ModifiedChanged, _
+                        cboJurHsuFl.ModifiedChanged, cboKakerituYouhi.ModifiedChanged, cboZaikoYouhi.ModifiedChanged, _
+                        cboTanaHou.ModifiedChanged, cboGenkaHou.ModifiedChanged, cboYoteiSurYouhi.ModifiedChanged, _
+                        txtYoteiSur.ModifiedChanged, txtTokskCd.ModifiedChanged, txtSirskCd.ModifiedChanged, _
+                        chkSunpouInjiFL.CheckedChanged, chkSyokeihiFl.CheckedChanged, chkKariHjoFl.CheckedChanged, _
+                        txtBugyoKariKmk.ModifiedChanged, txtDaijinKariKmk.ModifiedChanged, txtYayoiKariKmk.ModifiedChanged, _
+                        txtBugyoKariHjo.ModifiedChanged, txtDaijinKariHjo.ModifiedChanged, txtYayoiKariHjo.ModifiedChanged, _
+                        txtSurHgenTnkNuki.ModifiedChanged, txtJurHgenTnkNuki.ModifiedChanged, _
+                        txtSurHuriTnkNuki.ModifiedChanged, txtJurHuriTnkNuki.ModifiedChanged, txtChgTnkYmd.ModifiedChanged, _
+                        txtSurUriTnk1_Nuki.ModifiedChanged, txtSurUriTnk2_Nuki.ModifiedChanged, _
+                        txtSurUriTnk3_Nuki.ModifiedChanged, txtSurUriTnk4_Nuki.ModifiedChanged, _
+                        txtJurUriTnk1_Nuki.ModifiedChanged, txtJurUriTnk2_Nuki.ModifiedChanged, _
+                        txtJurUriTnk3_Nuki.ModifiedChanged, txtJurUriTnk4_Nuki.ModifiedChanged, _
+                        txtSurHuriTnkNuki_Bf.ModifiedChanged, txtJurHuriTnkNuki_Bf.ModifiedChanged, _
+                        txtSurUriTnk1_Nuki_Bf.ModifiedChanged, txtSurUriTnk2_Nuki_Bf.ModifiedChanged, _
+                        txtSurUriTnk3_Nuki_Bf.ModifiedChanged, txtSurUriTnk4_Nuki_Bf.ModifiedChanged, _
+                        txtJurUriTnk1_Nuki_Bf.ModifiedChanged, txtJurUriTnk2_Nuki_Bf.ModifiedChanged, _
+                        txtJurUriTnk3_Nuki_Bf.ModifiedChanged, txtJurUriTnk4_Nuki_Bf.ModifiedChanged, _
+                        txtSurHsirTnkNuki.ModifiedChanged, txtJurHsirTnkNuki.ModifiedChanged
 
 
         ' Only edit mode tracks changes. In add mode nothing is switched.

@@ -262,6 +262,17 @@ Partial Public Class FRM_M52_001
         End If
     End Sub
 
+    ''' <summary>商品コードで Enter：入力があれば次の項目へ（検証で読込み）、空なら参照画面（M32・M42 の txtCd_KeyDown と同じ）</summary>
+    Private Sub txtCd_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles txtCd.KeyDown
+        If e.KeyCode = Keys.Enter Then
+            If txtCd.Text <> "" Then
+                SelectNextControl(txtCd, True, True, True, True)
+            Else
+                txtCd.ShowSansyo(New KeyEventArgs(Keys.F4))
+            End If
+        End If
+    End Sub
+
     ''' <summary>個別を新規入力の状態にする</summary>
     Private Sub KobetuInitContorl()
         lblMode.Text = "新規"
@@ -283,8 +294,9 @@ Partial Public Class FRM_M52_001
         If FK01.gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
             FK04.FK04_GetComboSelectIndex(cboJigyou, FK01.gstrInpJigyou, True, 0, 0)
         End If
-        cboKazeiUricd.SelectedIndex = MstDef.GetValListIdx(m_listKazeiUri, FK01.gunyKAZEI_URI_CD)
-        cboKazeiSircd.SelectedIndex = MstDef.GetValListIdx(m_listKazeiSir, FK01.gunyKAZEI_SIR_CD)
+        '課税区分は運用設定の区分（設定が無い・リストに無いときは先頭）
+        FK04.FK04_GetComboSelectIndex(cboKazeiUricd, FK01.gunyKAZEI_URI_CD, True, 0, 0)
+        FK04.FK04_GetComboSelectIndex(cboKazeiSircd, FK01.gunyKAZEI_SIR_CD, True, 0, 0)
         cboTanaHou.SelectedIndex = MstDef.GetValListIdx(m_listTanaHou, CStr(FK01.gunyTANA_HOU))
         cboGenkaHou.SelectedIndex = MstDef.GetValListIdx(m_listGenkaHou, CStr(FK01.gunyGENKA_HOU))
         cboZaikoYouhi.SelectedIndex = MstDef.GetValListIdx(m_listZaikoYouhi, "1")
