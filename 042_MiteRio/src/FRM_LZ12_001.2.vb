@@ -9,6 +9,118 @@ Imports GrapeCity.Win.Editors
 Partial Public Class FRM_LZ12_001
     Inherits FRM_COM01_001
 
+#Region "コンストラクタ"
+    '****************************************************************************************** 
+    '処 理 名：フォーム生成（画面位置・サイズとプレビュー有無の復元、スプレッド定義、
+    '          明細から開く入力画面の権限とパス、抽出条件の初期化と画面の条件のクリア）
+    '****************************************************************************************** 
+    Public Sub New()
+
+        InitializeComponent()
+
+        Dim strErrMsg As String = ""
+        Dim strValue As String = ""
+
+        Try
+            Me.Text = lblFrmTitle.Text
+            pnl1.Visible = False
+            pnl1.Dock = DockStyle.Fill
+
+            '自画面のINIから画面位置・サイズを復元する
+            If Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strValue) = 0 And strValue <> "" Then
+                If strValue = CStr(FormWindowState.Maximized) Then
+                    WindowState = FormWindowState.Maximized
+                ElseIf strValue <> CStr(FormWindowState.Minimized) Then
+                    If Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strValue) = 0 And strValue <> "" Then
+                        Me.Width = CInt(strValue)
+                    End If
+                    If Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strValue) = 0 And strValue <> "" Then
+                        Me.Height = CInt(strValue)
+                    End If
+                    If Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strValue) = 0 And strValue <> "" Then
+                        Me.Top = CInt(strValue)
+                    End If
+                    If Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strValue) = 0 And strValue <> "" Then
+                        Me.Left = CInt(strValue)
+                    End If
+                End If
+            End If
+
+            'プレビュー有無
+            If Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", strValue) = 0 And strValue = "0" Then
+                chkPreview.Checked = False
+            Else
+                chkPreview.Checked = True
+            End If
+
+            pnl1.SendToBack()
+            pnlFoot.SendToBack()
+            pnlTitle.SendToBack()
+
+            spdMain.Visible = False
+            spdMain.Dock = DockStyle.Fill
+
+            'スプレッド定義
+            If SetSpdDefine() <> 0 Then Exit Sub
+
+            '明細から開く入力画面の権限とパス
+            If FK01.FK01_GetKengen(C_URIINP_PGID, FK01.gstrInpMan, m_nKyokaKbn_UriInp, strErrMsg) <> 0 Then Exit Sub
+            Com05_PathBuild(FK01.gstrExeDirNm, C_URIINP_EXENAME, m_exePath_UriInp)
+            If FK01.FK01_GetKengen(C_SIRINP_PGID, FK01.gstrInpMan, m_nKyokaKbn_SirInp, strErrMsg) <> 0 Then Exit Sub
+            Com05_PathBuild(FK01.gstrExeDirNm, C_SIRINP_EXENAME, m_exePath_SirInp)
+            If FK01.FK01_GetKengen(C_NSKINP_PGID, FK01.gstrInpMan, m_nKyokaKbn_NskInp, strErrMsg) <> 0 Then Exit Sub
+            Com05_PathBuild(FK01.gstrExeDirNm, C_NSKINP_EXENAME, m_exePath_NskInp)
+            If FK01.FK01_GetKengen(C_CUTINP_PGID, FK01.gstrInpMan, m_nKyokaKbn_CutInp, strErrMsg) <> 0 Then Exit Sub
+            Com05_PathBuild(FK01.gstrExeDirNm, C_CUTINP_EXENAME, m_exePath_CutInp)
+            If FK01.FK01_GetKengen(C_PRDINP_PGID, FK01.gstrInpMan, m_nKyokaKbn_PrdInp, strErrMsg) <> 0 Then Exit Sub
+            Com05_PathBuild(FK01.gstrExeDirNm, C_PRDINP_EXENAME, m_exePath_PrdInp)
+            If FK01.FK01_GetKengen(C_MACINP_PGID, FK01.gstrInpMan, m_nKyokaKbn_MacInp, strErrMsg) <> 0 Then Exit Sub
+            Com05_PathBuild(FK01.gstrExeDirNm, C_MACINP_EXENAME, m_exePath_MacInp)
+
+            '印刷条件とテンプレート名
+            m_prtJoken = New System.Text.StringBuilder
+            m_ExcelTemplateNm = "FkHb_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
+
+            '条件の初期化（前回の詳細設定を読む）
+            MDL_LZ12_Main.m_Joken.Initialize()
+            ReadIni()
+
+            SetMaxMinValueKeta()
+
+            '期間は今月、他の条件は空
+            txtKikanFr.Text = Now.ToString("yyyyMM", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "01"
+            txtKikanTo.Text = Com06_99toDD(Now.ToString("yyyyMM", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "99")
+            cboHinNarabi.SelectedIndex = HinNarabi.Cd
+            txtSoukoCd.Text = ""
+            lblSoukoNm.Text = ""
+            txtHinCdFr.Text = ""
+            lblHinRmFr.Text = ""
+            txtHinCdTo.Text = ""
+            lblHinRmTo.Text = ""
+            txtKousyuCd.Text = ""
+            lblKousyuNm.Text = ""
+            txtKeijouCd.Text = ""
+            lblKeijouNm.Text = ""
+            txtSunpou1.Text = ""
+            txtSunpou2.Text = ""
+            txtSunpou3.Text = ""
+            txtSunpou4.Text = ""
+            txtLotNo.Text = ""
+
+        Catch ex As Exception
+            Dim st As New System.Diagnostics.StackTrace()
+            Dim sf As System.Diagnostics.StackFrame = st.GetFrame(0)
+            strErrMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod().ReflectedType.ToString & vbCrLf & sf.GetMethod().Name
+        Finally
+            If strErrMsg <> "" Then
+                MessageBox.Show(strErrMsg, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                DialogResult = DialogResult.Abort
+            End If
+        End Try
+
+    End Sub
+#End Region
+
     '****************************************************************************************** 
     '処 理 名：初期表示
     '関 数 名：Form_Load
