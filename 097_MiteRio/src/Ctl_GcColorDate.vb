@@ -3,13 +3,13 @@ Imports System.Globalization
 Imports GrapeCity.Win.Editors
 
 ''' <summary>
-''' Date box of the project: a GcDate whose Text is the date as yyyyMMdd (the form the code and the database
+''' Date box of the project: a GcDateTime (the editor type the forms test for) whose Text is the date as yyyyMMdd (the form the code and the database
 ''' use), shown as yyyy/MM/dd when it does not have the focus, with the CtlDef colours and a range of its own
 ''' (orgMinValue to orgMaxValue, written "yyyy/MM/dd") with what to do with a date outside it or an entry that
 ''' is no date (orgInvalidValueAction).
 ''' </summary>
 Public Class Ctl_GcColorDate
-    Inherits GrapeCity.Win.Editors.GcDate
+    Inherits GrapeCity.Win.Editors.GcDateTime
 
     Private ReadOnly m_Colors As GcColorSwitcher
     Private ReadOnly m_Range As New GcColorDateRange()

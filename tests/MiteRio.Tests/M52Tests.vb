@@ -129,6 +129,20 @@ Public Class M52Tests
     End Sub
 
     <Fact>
+    Public Sub Changing_only_the_price_change_date_enables_F5_and_is_saved()
+        SeedHin("TM52E")
+        Using f As New FRM_M52_001
+            f.Show()
+            Application.DoEvents()
+            EnterCode(f, "TM52E")
+            Assert.False(f.btnF5.Enabled)
+            f.txtChgTnkYmd.Text = "20261201"      '日付の欄(GcDateTime)の変更も変更として扱う
+            PressF5(f)
+        End Using
+        Assert.Equal("20261201", CStr(Query("SELECT CHG_TNK_YMD FROM M52_HIN WHERE KAISYA_CD = '0001' AND HIN_CD = 'TM52E'")("CHG_TNK_YMD")).Trim)
+    End Sub
+
+    <Fact>
     Public Sub F11_copies_the_loaded_item_under_a_new_code()
         SeedHin("TM52E")
         Using f As New FRM_M52_001
