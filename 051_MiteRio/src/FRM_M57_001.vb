@@ -344,7 +344,7 @@ Public Class FRM_M57_001
             End If
 
             '入力可能列
-            If m_kengenUpd = True And spdMaster.ActiveSheet.Cells(PI_FirstRow, CInt(enmCol.TrkYmd)).Text = "" Then
+            If m_kengenUpd = True Then
                 '権限がある場合(以前に取得していたらロックする・・・他にこのコードを入力した行がある場合・・・ってことはないか)
                 SpdComm.SetCellState(spdMaster.ActiveSheet, PI_FirstRow, CInt(enmCol.BnrCd), PI_LastRow, spdMaster.ActiveSheet.ColumnCount - 1, SpdComm.genmCellState.Editable_NoSkip)
 
