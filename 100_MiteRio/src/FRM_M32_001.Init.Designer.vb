@@ -1199,6 +1199,7 @@ Partial Public Class FRM_M32_001
         Me.Label21.Visible = False
         Me.pnlKobetuBody.Controls.Add(Me.Label21)
         Me.txtCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Toksk
+        Me.txtCd.orgNeedValidCheck = False
         Me.txtEigTntCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Tanto
         Me.txtTikuCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Tiku
         Me.txtTokskBnrCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.TokskBnr

@@ -888,6 +888,7 @@ Partial Public Class FRM_M42_001
         Me.Label29.Visible = False
         Me.pnlKobetuBody.Controls.Add(Me.Label29)
         Me.txtCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Sirsk
+        Me.txtCd.orgNeedValidCheck = False
         Me.txtEigTntCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Tanto
         Me.txtEigTntCd.orgLabelRm = Me.lblTanRm
         Me.txtTikuCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Tiku

@@ -1,14 +1,18 @@
 Imports System.ComponentModel
 Imports System.Reflection
+Imports System.Windows.Forms
 Imports Xunit
 
 ''' <summary>
-''' M32 得意先登録: 得意先の登録・一覧検索・削除（画面 FRM_M32_001 の更新・表示処理を画面と同じ呼び方で）
+''' M32 得意先登録: 得意先の登録・一覧検索・削除（画面 FRM_M32_001 の更新・表示処理を画面と同じ呼び方で）と、
+''' 画面でコードを入れて Enter（コード欄の Validating/Validated）からの新規登録・修正・削除・複写、テキスト出力（FRM_M32_002）
 ''' </summary>
 Public Class M32Tests
     Implements IDisposable
 
     Private ReadOnly m_frm As FRM_M32_001
+    Private ReadOnly m_outFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "M32Tests_out.txt")
+    Private ReadOnly m_oldKyoka As Integer = FK01.glngKyokaKbn
 
     Public Sub New()
         ProgramRunner.InitFK01()
@@ -18,13 +22,17 @@ Public Class M32Tests
 
     Private Sub Cleanup()
         For Each tbl As String In {"M32_TOKSK", "M63_SEQSK_ZAN", "MR32_TOKSK_LOG"}
-            FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = '0001' AND TOKSK_CD IN ('TM32A', 'TM32B', 'TM32C')")
+            FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = '0001' AND TOKSK_CD IN ('TM32A', 'TM32B', 'TM32C', 'TM32N', 'TM32P', 'TM32Q')")
         Next
+        FK01.gcnnMain.RunSql("DELETE FROM M31_TOKSK_BNR WHERE KAISYA_CD = '0001' AND TOKSK_BNR_CD = 'T32'")
+        FK01.gcnnMain.RunSql("DELETE FROM M23_KAISYU WHERE KAISYA_CD = '0001' AND KAISYU_CD = 'T32'")
+        IO.File.Delete(m_outFile)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         m_frm.Dispose()
         Cleanup()
+        FK01.glngKyokaKbn = m_oldKyoka
     End Sub
 
     Private Function Invoke(ByVal PI_Name As String, ByVal ParamArray PI_Args() As Object) As Object
@@ -73,6 +81,135 @@ Public Class M32Tests
         Write(New List(Of CLS_M32_Toksk.gtypToksk) From {NewToksk("TM32C", "テスト得意先C", MstDef.defKousin.Add)})
         Write(New List(Of CLS_M32_Toksk.gtypToksk) From {NewToksk("TM32C", "", MstDef.defKousin.Del)})
         Assert.Empty(Search("TM32C"))
+    End Sub
+
+    '==========================================================================================
+    ' 画面(FRM_M32_001)で: コード欄に新しいコードを入れて Enter（txtCd の KeyDown → 次の項目へ → Validating/Validated）
+    '==========================================================================================
+
+    ''' <summary>担当者 9999（全権限）で画面を開く。得意先分類・回収方法はマスタ登録で入れた行として用意する</summary>
+    Private Shared Function NewForm() As FRM_M32_001
+        FK01.gcnnMain.RunSql("INSERT INTO M31_TOKSK_BNR (KAISYA_CD, TOKSK_BNR_CD, TOKSK_BNR_NM, INPMAN) VALUES ('0001', 'T32', N'テスト分類', '9999')")
+        FK01.gcnnMain.RunSql("INSERT INTO M23_KAISYU (KAISYA_CD, KAISYU_CD, KAISYU_NM, LINE_NO, INPMAN) VALUES ('0001', 'T32', N'テスト回収', 1, '9999')")
+        FK01.glngKyokaKbn = FK01.GC_KENGEN_MASK_ALL
+        Dim f As New FRM_M32_001
+        f.Show()
+        Application.DoEvents()
+        Return f
+    End Function
+
+    ''' <summary>利用者と同じく、コード欄にコードを入れて Enter を押す</summary>
+    Private Shared Sub EnterCode(ByVal f As FRM_M32_001, ByVal PI_Cd As String)
+        f.txtCd.Focus()
+        f.txtCd.Text = PI_Cd
+        GetType(Control).GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f.txtCd, {New KeyEventArgs(Keys.Enter)})
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>F キーのボタンを押し、更新（バックグラウンド）が終わるまで待つ</summary>
+    Private Shared Sub Press(ByVal f As FRM_M32_001, ByVal btn As Button)
+        btn.PerformClick()
+        Dim limit As DateTime = Now.AddSeconds(30)
+        Do
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop While (f.bgWorkerKousin.IsBusy OrElse Not f.Enabled) AndAlso Now < limit
+    End Sub
+
+    ''' <summary>次に開くモーダル画面(メッセージボックス・複写)を PI_Do で閉じる。メッセージボックスの本文を返す</summary>
+    Private Shared Function OnNextDialog(ByVal PI_Do As Action(Of Form)) As Func(Of String)
+        Dim text As String = Nothing
+        Dim limit As DateTime = Now.AddSeconds(30)
+        Dim tm As New Timer With {.Interval = 100}
+        AddHandler tm.Tick, Sub()
+                                If Now > limit Then tm.Stop()
+                                For Each fm As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                    If fm.Modal Then
+                                        tm.Stop()
+                                        Dim fi As FieldInfo = fm.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+                                        If fi IsNot Nothing Then text = CStr(fi.GetValue(fm))
+                                        PI_Do(fm)
+                                        Exit For
+                                    End If
+                                Next
+                            End Sub
+        tm.Start()
+        Return Function() text
+    End Function
+
+    Private Shared Function Toksk(ByVal PI_Cd As String) As DataRow
+        Dim ds As New DataSet
+        FK01.gcnnMain.ExecuteAdapter("SELECT TOKSK_CD, TOKSK_NM1, TOKSK_RM, ADR1, SEQSK_CD, CNTER FROM M32_TOKSK WHERE KAISYA_CD = '0001' AND TOKSK_CD = '" & PI_Cd & "'", ds, "")
+        Return If(ds.Tables(0).Rows.Count = 0, Nothing, ds.Tables(0).Rows(0))
+    End Function
+
+    <Fact>
+    Public Sub Form_registers_new_codes_changes_deletes_and_copies_a_customer()
+        Using f As FRM_M32_001 = NewForm()
+            For Each c As String() In {New String() {"TM32N", "テスト商事"}, New String() {"TM32P", "第二物産"}}
+                EnterCode(f, c(0))
+                Assert.Equal(c(0), f.txtCd.Text)
+                Assert.Equal("新規", f.lblMode.Text)
+                f.txtNm1.Text = c(1) : f.txtRm.Text = c(1)
+                f.txtTokskBnrCd.Text = "T32" : f.txtEigTntCd.Text = "9999" : f.txtKaisyuCd1.Text = "T32"
+                Press(f, f.btnF5)
+                Assert.Equal(c(1), CStr(Toksk(c(0))("TOKSK_NM1")))
+            Next
+            '修正
+            EnterCode(f, "TM32N")
+            Assert.Equal("修正", f.lblMode.Text)
+            f.txtAdr1.Text = "東京都千代田区"
+            Press(f, f.btnF5)
+            Assert.Equal("東京都千代田区", CStr(Toksk("TM32N")("ADR1")))
+            Assert.Equal(1, CInt(Toksk("TM32N")("CNTER")))
+            '削除(確認に Yes)
+            EnterCode(f, "TM32P")
+            OnNextDialog(Sub(fm) fm.DialogResult = DialogResult.Yes)
+            Press(f, f.btnF9)
+            Assert.Null(Toksk("TM32P"))
+            '複写(F11: 新しいコードを入れて OK → 新規で登録)
+            EnterCode(f, "TM32N")
+            OnNextDialog(Sub(fm)
+                             CType(fm, FRM_M32_004).txtNewTokskCd.Text = "TM32Q"
+                             CType(fm, FRM_M32_004).btnOK.PerformClick()
+                         End Sub)
+            Press(f, f.btnF11)
+            Assert.Equal("新規", f.lblMode.Text)
+            Press(f, f.btnF5)
+            Dim q As DataRow = Toksk("TM32Q")
+            Assert.Equal("テスト商事", CStr(q("TOKSK_NM1")))
+            Assert.Equal("東京都千代田区", CStr(q("ADR1")))
+            Assert.Equal("TM32Q", CStr(q("SEQSK_CD")).Trim)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Form_refuses_a_new_customer_without_a_name()
+        Using f As FRM_M32_001 = NewForm()
+            EnterCode(f, "TM32N")
+            f.txtRm.Text = "テスト"
+            f.txtTokskBnrCd.Text = "T32" : f.txtEigTntCd.Text = "9999" : f.txtKaisyuCd1.Text = "T32"
+            Dim msg As Func(Of String) = OnNextDialog(Sub(fm) fm.Close())
+            Press(f, f.btnF5)
+            Assert.Equal("得意先名を入力して下さい。", msg())
+            Assert.Null(Toksk("TM32N"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub List_output_writes_the_customers_to_a_text_file()
+        Write(New List(Of CLS_M32_Toksk.gtypToksk) From {NewToksk("TM32A", "テスト得意先A", MstDef.defKousin.Add),
+                                                          NewToksk("TM32B", "テスト得意先B", MstDef.defKousin.Add)})
+        Search("TM32")
+        Using frm As New FRM_M32_002
+            Dim cols As New List(Of MstDef.gtypMstListKoumoku)
+            frm.CreateKoumokuList(cols)
+            Dim sel As List(Of MstDef.gtypMstListKoumoku) = cols.FindAll(Function(c) c.SqlColNm = "TOKSK_CD" Or c.SqlColNm = "TOKSK_NM1" Or c.SqlColNm = "SEQSK_RM")
+            Dim msg As String = ""
+            Assert.True(frm.MakeTxt(sel, m_outFile, True, ",", """", msg) = 0, msg)
+        End Using
+        Dim lines() As String = IO.File.ReadAllLines(m_outFile, System.Text.Encoding.GetEncoding("shift_jis"))
+        Assert.Equal({"得意先コード,得意先名１,請求先略名", """TM32A"",""テスト得意先A"",""テスト得意先A""", """TM32B"",""テスト得意先B"",""テスト得意先B"""}, lines)
     End Sub
 
 End Class
