@@ -453,7 +453,8 @@ Public Class FRM_M02_002
     End Sub
 
     ''' <summary>
-    ''' btnAdd starts disabled in the designer and is enabled by this handler.
+    ''' btnAdd and btnDelete start disabled in the designer; FncShowItiran enables them once the
+    ''' list shows, and this handler enables btnAdd.
     ''' </summary>
     Private Sub spdMain_ButtonClicked(sender As Object, e As EditorNotifyEventArgs) Handles spdMain.ButtonClicked
         SetLineBackColor(e.Row)
@@ -801,6 +802,9 @@ Public Class FRM_M02_002
 
             'データがある状態で色つけ処理
             Call SetLineBackColor(spdMain.ActiveSheet.RowCount - 1)
+            '最終行を元に追加、チェックした最終行を削除できる
+            btnAdd.Enabled = True
+            btnDelete.Enabled = True
 
             '編集アクティブにする
             Me.ActiveControl = spdMain

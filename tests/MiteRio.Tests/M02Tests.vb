@@ -1,8 +1,10 @@
+Imports System.Reflection
+Imports System.Windows.Forms
 Imports Xunit
 
 ''' <summary>
 ''' M02 会社登録: 会社情報の登録・変更(FRM_M02_001)、販売年度の一覧・追加・削除(FRM_M02_002 / FRM_M02_004 /
-''' CLS_C02_HanbNdo)。テスト専用の会社コード T902 を使い、0001 の会社情報には触れない。
+''' CLS_C02_HanbNdo、画面の追加・削除ボタンからも)。テスト専用の会社コード T902 を使い、0001 の会社情報には触れない。
 ''' </summary>
 Public Class M02Tests
     Implements IDisposable
@@ -111,6 +113,56 @@ Public Class M02Tests
         Dim lst As New List(Of CLS_C02_HanbNdo.gtypHanbNdo)
         MDL_M02_Main.m_clsHanbNdo.GetHanbNdo(lst, msg, C_TEST_KAI)
         Assert.Equal(1, lst.Count)
+    End Sub
+
+    ''' <summary>次に開くモーダル画面(一番新しいもの)を PI_Do で閉じる。メッセージボックスならその本文を返す</summary>
+    Private Shared Function OnNextDialog(ByVal PI_Do As Action(Of Form)) As Func(Of String)
+        Dim text As String = Nothing
+        Dim limit As DateTime = Now.AddSeconds(30)
+        Dim tm As New Timer With {.Interval = 100}
+        AddHandler tm.Tick, Sub()
+                                If Now > limit Then tm.Stop()
+                                Dim fm As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(o) o.Modal)
+                                If fm Is Nothing Then Exit Sub
+                                tm.Stop()
+                                Dim fi As FieldInfo = fm.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+                                If fi IsNot Nothing Then text = CStr(fi.GetValue(fm))
+                                PI_Do(fm)
+                            End Sub
+        tm.Start()
+        Return Function() text
+    End Function
+
+    <Fact>
+    Public Sub HanbNdo_screen_adds_the_next_period_and_deletes_the_last()
+        Using f As New FRM_M02_002
+            f.m_kaisyaCd = C_TEST_KAI
+            f.Show()
+            Application.DoEvents()
+            '追加: 前期の至年月日より前の決算年月日は断られ、次の決算年月日で追加される
+            Dim refused As Func(Of String) = Nothing
+            OnNextDialog(Sub(dlg)
+                             Dim add As FRM_M02_004 = CType(dlg, FRM_M02_004)
+                             add.txtSetlYmd.Text = "20250399"
+                             refused = OnNextDialog(Sub(box) box.Close())
+                             add.btnOk.PerformClick()
+                             add.txtSetlYmd.Text = "20260399"
+                             add.btnOk.PerformClick()
+                         End Sub)
+            f.btnAdd.PerformClick()
+            Assert.Equal("決算年月日は前期の至年月日より後の日付を入力してください", refused())
+            Assert.Equal(3, f.spdMain.ActiveSheet.RowCount)
+            Assert.Equal("20260399", f.spdMain.ActiveSheet.Cells(2, 1).Text)
+            '削除: チェックのついた最終行(確認に Yes)
+            OnNextDialog(Sub(box) box.DialogResult = DialogResult.Yes)
+            f.btnDelete.PerformClick()
+            Assert.Equal(2, f.spdMain.ActiveSheet.RowCount)
+            f.Close()
+        End Using
+        Dim ds As New DataSet
+        FK01.gcnnMain.ExecuteAdapter("SELECT SETL_YMD, KISU FROM C02_HANB_NDO WHERE KAISYA_CD = 'T902' ORDER BY SETL_YMD", ds, "H")
+        Assert.Equal(2, ds.Tables("H").Rows.Count)
+        Assert.Equal("20250399", CStr(ds.Tables("H").Rows(1)("SETL_YMD")).Trim)
     End Sub
 
 End Class
