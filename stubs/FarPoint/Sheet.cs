@@ -792,8 +792,9 @@ namespace FarPoint.Win.Spread
             {
                 foreach (var si in sortInfo)
                 {
-                    int res = si.Comparer != null ? si.Comparer.Compare(a.GetValue(x, si.Index), a.GetValue(y, si.Index))
-                                                  : CompareValues(a.GetValue(x, si.Index), a.GetValue(y, si.Index));
+                    object vx = a.GetValue(x, si.Index), vy = a.GetValue(y, si.Index);
+                    if (si.Comparer == null && IsBlank(vx) != IsBlank(vy)) return IsBlank(vx) ? 1 : -1;  // blanks last, either way
+                    int res = si.Comparer != null ? si.Comparer.Compare(vx, vy) : CompareValues(vx, vy);
                     if (res != 0) return si.Ascending ? res : -res;
                 }
                 return x.CompareTo(y);
@@ -821,11 +822,12 @@ namespace FarPoint.Win.Spread
             SortRange(0, 0, RowCount, ColumnCount, true, new[] { new SortInfo(column, ascending) });
         }
 
+        private static bool IsBlank(object v) => v == null || v is DBNull || (v is string s && s.Length == 0);
+
         internal static int CompareValues(object a, object b)
         {
-            bool na = a == null || a is DBNull || (a is string sa && sa.Length == 0);
-            bool nb = b == null || b is DBNull || (b is string sb && sb.Length == 0);
-            if (na || nb) return na == nb ? 0 : na ? -1 : 1;
+            bool na = IsBlank(a), nb = IsBlank(b);
+            if (na || nb) return na == nb ? 0 : na ? 1 : -1;
             if (a is DateTime da && b is DateTime db) return da.CompareTo(db);
             var xa = NumberCellType.ToNumber(a); var xb = NumberCellType.ToNumber(b);
             bool numA = !(a is string) || xa != null, numB = !(b is string) || xb != null;
