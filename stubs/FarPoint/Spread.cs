@@ -259,7 +259,7 @@ namespace FarPoint.Win.Spread
             public List<int[]> HeaderRows = new List<int[]>();  // {headerRow, y, h}
             public List<int[]> HeaderCols = new List<int[]>();  // {headerCol, x, w}
             public Rectangle ScrollRect;                       // region of scrolling rows x scrolling columns
-            public int FrozenCols, FrozenRows, TrailRows, TrailStart;
+            public int FrozenCols, FrozenRows, TrailRows, TrailStart, TrailTop;
         }
         private Geometry geo;
 
@@ -350,6 +350,7 @@ namespace FarPoint.Win.Spread
             s.topRow = Math.Max(g.FrozenRows, Math.Min(s.topRow, Math.Max(g.FrozenRows, trailStart - 1)));
             for (int r = s.topRow; r < trailStart && y < scrollBottom; r++) if (d.RowVisible(r)) { int h = d.RowHeight(r); g.Rows.Add(new[] { r, y, h }); y += h; }
             int ty = Math.Min(y, scrollBottom);
+            g.TrailTop = ty;   // right under the last data row when the data rows do not fill the grid
             for (int r = trailStart; r < s.RowCount; r++) if (d.RowVisible(r)) { int h = d.RowHeight(r); g.Rows.Add(new[] { r, ty, h }); ty += h; }
             g.ScrollRect = Rectangle.FromLTRB(g.X0 + g.FrozenW, g.Y0 + g.FrozenH, inner.Right, scrollBottom);
             return g;
@@ -773,7 +774,7 @@ namespace FarPoint.Win.Spread
             int right = col < g.FrozenCols ? g.X0 + g.FrozenW : g.Cells.Right;
             int top, bottom;
             if (row < g.FrozenRows) { top = g.Y0; bottom = g.Y0 + g.FrozenH; }
-            else if (g.TrailRows > 0 && row >= g.TrailStart) { top = g.ScrollRect.Bottom; bottom = g.Cells.Bottom; }
+            else if (g.TrailRows > 0 && row >= g.TrailStart) { top = g.TrailTop; bottom = g.Cells.Bottom; }
             else { top = g.Y0 + g.FrozenH; bottom = g.ScrollRect.Bottom; }
             return Rectangle.FromLTRB(left, top, right, bottom);
         }
