@@ -345,9 +345,26 @@ public sealed class Translator
             if (ob >= 0 && !lastHasTop)
             {
                 orderTail = last.GetRange(ob, last.Count - ob); last.RemoveRange(ob, last.Count - ob);
-                // SQL Server lets the ORDER BY of a UNION name a column as alias.column; PostgreSQL knows only the result columns
+                // SQL Server lets the ORDER BY of a UNION name a column as alias.column and takes the first item of the first
+                // select list that is that column; PostgreSQL knows only the result columns, so the term becomes that item's
+                // position (or the bare column name where no item is that column)
+                var first = blocks[0];
+                while (first.Count == 1 && first[0].Kind == TK.Group) first = first[0].Items;
+                var items = SelectItemRanges(first);
                 for (int k = orderTail.Count - 3; k >= 0; k--)
-                    if (orderTail[k].IsName && orderTail[k + 1].IsOp(".") && orderTail[k + 2].IsName && (k == 0 || !orderTail[k - 1].IsOp("."))) orderTail.RemoveRange(k, 2);
+                    if (orderTail[k].IsName && orderTail[k + 1].IsOp(".") && orderTail[k + 2].IsName && (k == 0 || !orderTail[k - 1].IsOp(".")))
+                    {
+                        int pos = 0;
+                        for (int j = 0; j < items.Count && pos == 0; j++)
+                        {
+                            var (st, en) = ItemExpr(first, items[j].Item1, items[j].Item2);
+                            if (en - st == 3 && first[st].IsName && first[st + 1].IsOp(".") && first[st + 2].IsName
+                                && string.Equals(first[st].Text, orderTail[k].Text, StringComparison.OrdinalIgnoreCase)
+                                && string.Equals(first[st + 2].Text, orderTail[k + 2].Text, StringComparison.OrdinalIgnoreCase)) pos = j + 1;
+                        }
+                        if (pos > 0) { orderTail.RemoveRange(k, 3); orderTail.Insert(k, Node.Num(pos.ToString())); }
+                        else orderTail.RemoveRange(k, 2);
+                    }
             }
             HarmonizeUnion(blocks);
         }
