@@ -63,6 +63,32 @@ Public Class FRM_LU61_001
     End Sub
 
     ''' <summary>
+    ''' 集計の列名に見出しを付ける（概況の表は見出しの名前で列を作っている）。
+    ''' 列は表が見えるときに作られるので（タブの後ろの表はタブを開いたとき）、結び付けが済むたびに付ける
+    ''' </summary>
+    Private Sub dgv_DataBindingComplete(ByVal sender As Object, ByVal e As DataGridViewBindingCompleteEventArgs) _
+        Handles dgvMoku.DataBindingComplete, dgvTokBest.DataBindingComplete, dgvHinBest.DataBindingComplete, dgvTanBest.DataBindingComplete
+        For Each col As DataGridViewColumn In CType(sender, DataGridView).Columns
+            col.HeaderText = ColTitle(col.DataPropertyName)
+        Next
+    End Sub
+
+    ''' <summary>集計(MDL_LU61_001)の列名 → 見出し（ベスト10の金額は千円単位）</summary>
+    Private Shared ReadOnly m_ColTitle As String(,) = { _
+        {"JIGYOU_CD", "事業所"}, {"BUKA_CD", "部課"}, {"MOKUKIN", "売上目標"}, _
+        {"TOKSK_RM", "得意先"}, {"TOKSK_CD", "得意先コード"}, {"TOKSK_NEN_KIN", "売上高(千円)"}, _
+        {"HIN_RM", "商品"}, {"HIN_CD", "商品コード"}, {"HIN_NEN_KIN", "売上高(千円)"}, _
+        {"TAN_RM", "担当者"}, {"TAN_CD", "担当者コード"}, {"TAN_NEN_KIN", "売上高(千円)"}, _
+        {"GENKA", "原価(千円)"}, {"ARARI", "粗利(千円)"}}
+
+    Private Shared Function ColTitle(ByVal PI_ColNm As String) As String
+        For i As Integer = 0 To m_ColTitle.GetUpperBound(0)
+            If m_ColTitle(i, 0) = PI_ColNm Then Return m_ColTitle(i, 1)
+        Next
+        Return PI_ColNm
+    End Function
+
+    ''' <summary>
     ''' 条件から各集計を取り出し、表示用の表を作る
     ''' </summary>
     ''' <param name="PI_Joken">検索条件</param>

@@ -54,10 +54,32 @@ Public Class FRM_LS31_001
                 Exit Sub
             End If
             Me.dgvMain.DataSource = m_ds.Tables(0)
+            '元帳の項目に見出しを付け、並べ替えや計算にだけ使う列は出さない
+            For Each col As DataGridViewColumn In Me.dgvMain.Columns
+                col.HeaderText = ColTitle(col.DataPropertyName)
+                col.Visible = col.HeaderText <> ""
+            Next
         Finally
             Me.Cursor = Cursors.Default
         End Try
     End Sub
+
+    ''' <summary>明細(GetData_T / GetData_S)の列名 → 見出し（得意先元帳 FRM_LU31_001 の見出しに倣う。支払の行は商品コードに手形No、規格に手形期日）</summary>
+    Private Shared ReadOnly m_ColTitle As String(,) = { _
+        {"SIRSK_CD", "仕入先コード"}, {"SIRSK_RM", "仕入先略名"}, {"SIHSK_CD", "支払先コード"}, _
+        {"DEN_YMD", "伝票日付"}, {"DEN_NO", "伝票No"}, {"LINE_NO", "行No"}, {"DENKU_RM", "伝区"}, _
+        {"HIN_CD", "商品コード"}, {"HIN_NM1", "品名"}, {"KIKAKU", "規格・型番"}, {"LOT_NO", "LOTNo"}, _
+        {"INSU", "員数"}, {"JUR", "重量"}, {"SUR_TANI_NM", "単位"}, {"TANKA", "単価"}, _
+        {"SIR_KIN", "仕入金額"}, {"SIR_KAZEI_RM", "課税区分"}, {"SIR_ZEI", "消費税"}, _
+        {"MAX_KESI_YMD", "消込支払日"}, {"SHA_KIN", "支払額"}, _
+        {"CHOKUSO_NM1", "納入先名１"}, {"BIKOU", "備考"}, {"HIN_SYU_RM", "種別"}}
+
+    Private Shared Function ColTitle(ByVal PI_ColNm As String) As String
+        For i As Integer = 0 To m_ColTitle.GetUpperBound(0)
+            If m_ColTitle(i, 0) = PI_ColNm Then Return m_ColTitle(i, 1)
+        Next
+        Return ""
+    End Function
 
     Private Sub btnCsv_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCsv.Click
         Dim strERR As String = ""

@@ -113,13 +113,30 @@ Public Class FRM_LU02_001
         End If
         FK01_WriteOpeLog("表示", "入金日: " & txtDenYmdFr.Text & " ～ " & txtDenYmdTo.Text & ", 請求先: " & txtSeqskCd.Text)
         grdMain.DataSource = ds.Tables(0)
-        '表示項目の見出し
-        For Each cd As MDL_LU02_001.CellDef In m_curJoken.Hyoji_1
-            If cd.fieldNm <> "" AndAlso grdMain.Columns.Contains(cd.fieldNm) Then
-                grdMain.Columns(cd.fieldNm).HeaderText = cd.JpnNm
-            End If
+        '見出し: 明細は表示項目（１行目・２行目）の名称、合計表は並べ替えキーの名前（名称の列は見出しなし）と金額。どちらにもない列は出さない
+        For Each col As DataGridViewColumn In grdMain.Columns
+            Dim title As String = ColTitle(col.DataPropertyName)
+            col.Visible = title IsNot Nothing
+            If title IsNot Nothing Then col.HeaderText = title
         Next
     End Sub
+
+    ''' <summary>列の見出し（Nothing: 表に出さない列）</summary>
+    Private Function ColTitle(ByVal PI_ColNm As String) As String
+        If m_curJoken.SyukeiGokei Then
+            For n As Integer = 1 To 3
+                If m_curJoken.Key(n) = "" Then Continue For
+                If PI_ColNm = "KEY" & n & "_CD" Then Return m_curJoken.Key(n)
+                If PI_ColNm = "KEY" & n & "_NM" Then Return ""
+            Next
+            If PI_ColNm = "TARGET_KIN" Then Return MakeCellDef("金額").JpnNm
+            Return Nothing
+        End If
+        For Each cd As MDL_LU02_001.CellDef In m_curJoken.Hyoji_1.Concat(m_curJoken.Hyoji_2)
+            If cd.fieldNm <> "" AndAlso cd.fieldNm = PI_ColNm Then Return cd.JpnNm
+        Next
+        Return Nothing
+    End Function
 
     ''' <summary>F6 登録条件呼出（条件名の条件を読み込む）</summary>
     Protected Overrides Sub SubF6Syori()

@@ -72,21 +72,52 @@ Public Class FRM_LU42_001
 
     ''' <summary>対象伝票に応じた集計項目の選択肢（列挙値の順）</summary>
     Private Sub SetSyukeiItems()
-        Dim t As Type
-        Select Case cmbTaisyoDen.SelectedIndex
-            Case enmDenpyo.Jyu : t = GetType(enmSyukei_Jyu)
-            Case enmDenpyo.Htu : t = GetType(enmSyukei_Htu)
-            Case enmDenpyo.Sir : t = GetType(enmSyukei_Sir)
-            Case Else : t = GetType(enmSyukei_Uri)
-        End Select
+        Dim t As Type = SyukeiType()
         For Each cmb As ComboBox In New ComboBox() {cmbSyukei1, cmbSyukei2}
             cmb.Items.Clear()
             For Each nm As String In [Enum].GetNames(t)
-                If nm <> "EndList" Then cmb.Items.Add(nm)
+                If nm <> "EndList" Then cmb.Items.Add(SyukeiNm(nm))
             Next
             cmb.SelectedIndex = 0
         Next
     End Sub
+
+    ''' <summary>対象伝票の集計項目の列挙型</summary>
+    Private Function SyukeiType() As Type
+        Select Case cmbTaisyoDen.SelectedIndex
+            Case enmDenpyo.Jyu : Return GetType(enmSyukei_Jyu)
+            Case enmDenpyo.Htu : Return GetType(enmSyukei_Htu)
+            Case enmDenpyo.Sir : Return GetType(enmSyukei_Sir)
+            Case Else : Return GetType(enmSyukei_Uri)
+        End Select
+    End Function
+
+    ''' <summary>集計項目（列挙値の名前）の表示名</summary>
+    Private Function SyukeiNm(ByVal PI_EnumNm As String) As String
+        Select Case PI_EnumNm
+            Case "Nasi" : Return "なし"
+            Case "Toksk" : Return "得意先"
+            Case "Sirsk" : Return "仕入先"
+            Case "Hin" : Return "商品"
+            Case "TokskBnr" : Return "得意先分類"
+            Case "SirskBnr" : Return "仕入先分類"
+            Case "HinBnr1" : Return "商品分類１"
+            Case "HinBnr2" : Return "商品分類２"
+            Case "HinBnr3" : Return "商品分類３"
+            Case "HinBnr4" : Return "商品分類４"
+            Case "HinBnr5" : Return "商品分類５"
+            Case "HinBnr6" : Return "商品分類６"
+            Case "DenTanto" : Return "伝票担当者"
+            Case "DenJigyou" : Return "伝票事業所"
+            Case "DenBuka" : Return "伝票部課"
+            Case "DenTiku" : Return "伝票地区"
+            Case "EigTanto" : Return If(cmbTaisyoDen.SelectedIndex = enmDenpyo.Htu OrElse cmbTaisyoDen.SelectedIndex = enmDenpyo.Sir, "仕入先担当者", "得意先担当者")
+            Case "Nengetu" : Return "年月"
+            Case "DenYmd" : Return "伝票日付"
+            Case "NoukiYmd" : Return "納期"
+        End Select
+        Return PI_EnumNm
+    End Function
 
     Private Sub cmbTaisyoDen_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbTaisyoDen.SelectedIndexChanged
         If m_Loading Then Exit Sub
@@ -146,6 +177,17 @@ Public Class FRM_LU42_001
         Dim dt As DataTable = Nothing
         If Not Search(dt) Then Exit Sub
         dgvMain.DataSource = dt
+        '見出し: 集計キーのコードの列はその集計項目名、名称の列は見出しなし。なしのキーと計フラグの列は出さない
+        For Each col As DataGridViewColumn In dgvMain.Columns
+            Dim nm As String = col.DataPropertyName
+            If nm = "KEI_FL" Then
+                col.Visible = False
+            ElseIf nm.StartsWith("SYUKEI_CD") OrElse nm.StartsWith("SYUKEI_NM") Then
+                Dim k As Integer = CInt(nm.Substring(9)) - 1
+                col.Visible = m_joken.Syukei(k) <> 0
+                col.HeaderText = If(nm.StartsWith("SYUKEI_CD"), SyukeiNm([Enum].GetName(SyukeiType(), m_joken.Syukei(k))), "")
+            End If
+        Next
     End Sub
 
     Private Sub btnOutput_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOutput.Click
