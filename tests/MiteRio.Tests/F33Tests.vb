@@ -119,4 +119,23 @@ Public Class F33Tests
         Assert.Equal(15, MDL_F33_001.GrtLotRireki(993302, ds, msg))
     End Sub
 
+    <Fact>
+    Public Sub A_found_lot_shows_its_unit_prices_whole_beside_the_drop_down_buttons()
+        Using frm As New FRM_F33_001
+            frm.Show()
+            frm.txtSearch_LotNo.Text = "TF33A"
+            frm.btnSearch.PerformClick()
+            Application.DoEvents()
+            For Each box As Ctl_GcColorNum In {frm.txtInsuTanka, frm.txtJurTanka}
+                '値の欄（クライアント領域）とその右端のドロップダウンボタンは重ならない
+                Dim edge As Rectangle = box.Parent.RectangleToScreen(box.Bounds)
+                Dim btn As Control = box.Controls.Cast(Of Control).Concat(box.Parent.Controls.Cast(Of Control)) _
+                    .Single(Function(c) c IsNot box AndAlso c.Visible AndAlso c.Parent.RectangleToScreen(c.Bounds).IntersectsWith(edge))
+                Assert.False(btn.Parent.RectangleToScreen(btn.Bounds).IntersectsWith(box.RectangleToScreen(box.ClientRectangle)), box.Name)
+            Next
+            Assert.Equal("100", frm.txtInsuTanka.Text)
+            Assert.Equal("50", frm.txtJurTanka.Text)
+        End Using
+    End Sub
+
 End Class

@@ -94,4 +94,60 @@ Public Class LS01Tests
         Assert.True(MDL_LS01_Main.m_curJoken.Hyoji_1.Count > 0)
     End Sub
 
+    ''' <summary>LS01 の画面(決算年月日と運用マスタの名称は起動時の FK01_Initialize と同じ求め方で)</summary>
+    Private Shared Function NewForm() As FRM_LS01_001
+        Dim msg As String = ""
+        If FK01.gstrSetlYmd Is Nothing Then FK01.FK01_CalcKessanYmd(Today.ToString("yyyyMMdd", Globalization.DateTimeFormatInfo.InvariantInfo), FK01.gstrSetlYmd)
+        Assert.True(FK01.FK01_GetUnyoInfoComm(msg) = 0, msg)
+        Return New FRM_LS01_001
+    End Function
+
+    <Fact>
+    Public Sub The_grand_total_row_is_drawn_under_lines_that_do_not_fill_the_grid()
+        Using frm As FRM_LS01_001 = NewForm()
+            frm.Show()
+            frm.txtDenYmdFr.Text = "19990101"
+            frm.txtDenYmdTo.Text = "19990131"
+            frm.btnSearch.PerformClick()
+            Application.DoEvents()
+            Dim spd As FarPoint.Win.Spread.FpSpread = frm.spdMain
+            Dim sht As FarPoint.Win.Spread.SheetView = spd.ActiveSheet
+            '2明細・仕入先計・総合計(最下行に固定)
+            Assert.Equal(1, sht.FrozenTrailingRowCount)
+            Dim total As Integer = sht.RowCount - 1
+            Assert.EndsWith(" 計", CStr(sht.Cells(total, 1).Value))
+            Dim rc As Rectangle = spd.GetCellRectangle(0, 0, total, 1)
+            Dim below As Integer = rc.Bottom + 2 * rc.Height
+            Assert.True(below < spd.Height, "明細が表を埋めている")
+            Using bmp As New Bitmap(spd.Width, spd.Height)
+                spd.DrawToBitmap(bmp, New Rectangle(0, 0, spd.Width, spd.Height))
+                '総合計の行は描かれ、その下の何もない所とは色が違う
+                Assert.NotEqual(bmp.GetPixel(rc.Right - 3, rc.Top + rc.Height \ 2).ToArgb(), bmp.GetPixel(rc.Right - 3, below).ToArgb())
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Export_reads_the_lines_of_both_halves_in_slip_order()
+        SetJoken("仕入先別発注明細表(１行形式)")
+        FK01.gcnnMain.RunSql("INSERT INTO D22_HTU_BD (KAISYA_CD, HDATA_NO, HTU_NO, HMEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, HIN_NM1, KIN) VALUES " &
+                             "('0001', 98201, '98201', 2, 2, 'L1X', 'ZEIKIN', N'消費税', 100)")
+        Using frm As FRM_LS01_001 = NewForm()
+            'F9: 出力項目の定義、出力項目・並び順の指定(FRM_FK12_001 の既定: 全項目)の後でデータを読む
+            Dim t As Type = frm.GetType()
+            t.GetMethod("SubSetExportCol_Edit", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(frm, Nothing)
+            t.GetMethod("SubSetExportCol_Pivt", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(frm, Nothing)
+            Using dlg As New FRM_FK12_001("LS01", "発注明細表")
+                dlg.Show(m_owner)
+                dlg.btnOK.PerformClick()
+                Assert.Equal(DialogResult.OK, dlg.DialogResult)
+            End Using
+        End Using
+        Dim ds As New DataSet, msg As String = ""
+        Assert.True(MDL_LS01_001.GetExportData(MDL_LS01_Main.m_curJoken, ds, msg) = 0, msg)
+        '通常の明細と消費税の明細(UNION)を発注データNo、行Noの順に
+        Dim rows As DataRow() = ds.Tables(0).Rows.Cast(Of DataRow).ToArray()
+        Assert.Equal(New String() {"98201:1", "98201:2", "98202:1"}, rows.Select(Function(r) CInt(r(0)) & ":" & CInt(r(1))).ToArray())
+    End Sub
+
 End Class

@@ -172,4 +172,54 @@ Public Class M59Tests
         Assert.StartsWith("""" & C_KOUSYU & """,""テスト鋼種"",999,999.99", lines(2))
     End Sub
 
+    ''' <summary>一覧のセルに入り(EnterCell: ShowEditor)、エディタに値を打ってセルを離れる(LeaveCell: HideEditor)</summary>
+    Private Shared Sub TypeCell(ByVal frm As FRM_M59_001, ByVal row As Integer, ByVal col As FRM_M59_001.enmCol, ByVal value As Decimal)
+        Invoke(frm, "ShowEditor", New Object() {row, CInt(col)})
+        Dim ed As Ctl_GcColorNum = CType(frm.GetType().GetField("m_curEditor", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frm), Ctl_GcColorNum)
+        ed.Value = value
+        Invoke(frm, "HideEditor", New Object() {True})
+    End Sub
+
+    <Fact>
+    Public Sub A_band_typed_with_its_length_last_is_sorted_above_the_blank_entry_row_and_registered()
+        Dim pgId As String = FK01.gstrPgID, kyoka As Integer = FK01.glngKyokaKbn
+        FK01.gstrPgID = "M59"
+        FK01.glngKyokaKbn = FK01.GC_KENGEN_MASK_ALL     '管理者(担当9999)の権限
+        Try
+            Using frm As New FRM_M59_001()
+                frm.Show()
+                Assert.True(MDL_M59_Main.m_kengenUpd)
+                frm.txtKousyuCd.Text = C_KOUSYU
+                frm.txtKeijouCd.Text = C_KEIJOU
+                frm.cboTnkKbn.SelectedIndex = 0     '員数
+                frm.btnKakutei.PerformClick()
+                Dim limit As DateTime = Now.AddSeconds(30)
+                Do While frm.spdMeisai.ActiveSheet.RowCount < 2 AndAlso Now < limit
+                    Application.DoEvents()
+                Loop
+                '最大寸法の行と入力行: 入力行に寸法1・寸法2(次の入力行が足される)・単価、最後に長さ(並べ替え)
+                Assert.Equal(2, frm.spdMeisai.ActiveSheet.RowCount)
+                TypeCell(frm, 1, FRM_M59_001.enmCol.ToSunpou_1, 10D)
+                TypeCell(frm, 1, FRM_M59_001.enmCol.ToSunpou_2, 20D)
+                TypeCell(frm, 1, FRM_M59_001.enmCol.Tanka, 150D)
+                TypeCell(frm, 1, FRM_M59_001.enmCol.ToSunpou_4, 1000D)
+                With frm.spdMeisai.ActiveSheet
+                    Assert.Equal(3, .RowCount)
+                    Assert.Equal(10D, CDec(.Cells(0, FRM_M59_001.enmCol.ToSunpou_1).Value))
+                    Assert.Equal(999999.99D, CDec(.Cells(1, FRM_M59_001.enmCol.ToSunpou_1).Value))
+                    Assert.Equal("", .Cells(2, FRM_M59_001.enmCol.ToSunpou_1).Text)
+                End With
+                'F5: 入力チェックを通り、2つの寸法帯が登録される
+                Assert.Equal(0, Invoke(frm, "FncErrCheck_Kousin", New Object() {}))
+                Assert.Equal(0, Invoke(frm, "KousinTokskHinTnk", New Object() {}))
+            End Using
+        Finally
+            FK01.gstrPgID = pgId : FK01.glngKyokaKbn = kyoka
+        End Try
+        Dim lst As List(Of CLS_M59_KousyuTnk.gtypKousyuTnk) = Read()
+        Assert.Equal(2, lst.Count)
+        Assert.Equal(1000D, lst(0).TO_SUNPOU_4)
+        Assert.Equal(150D, lst(0).TANKA)
+    End Sub
+
 End Class
