@@ -100,4 +100,19 @@ Public Class LS31Tests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub F5_heads_the_ledger_columns_and_leaves_out_the_working_ones()
+        Using f As FRM_LS31_001 = Search(True)
+            f.Show()
+            f.btnSearch.PerformClick()
+            With f.dgvMain.Columns
+                Assert.Equal("伝票日付", .Item("DEN_YMD").HeaderText)
+                Assert.Equal("仕入金額", .Item("SIR_KIN").HeaderText)
+                Assert.Equal("支払額", .Item("SHA_KIN").HeaderText)
+                Assert.False(.Item("SORT_KEY").Visible)
+                Assert.False(.Item("KESI_TAISYO").Visible)
+            End With
+        End Using
+    End Sub
+
 End Class

@@ -134,4 +134,25 @@ Public Class LU02Tests
         Assert.Equal("並べ替え順を指定してください", msg)
     End Sub
 
+    <Fact>
+    Public Sub F5_heads_the_lines_with_their_display_items_and_the_totals_with_their_sort_keys()
+        Using frm As New FRM_LU02_001
+            frm.Show()
+            frm.txtSeqskCd.Text = "TLU02T"
+            frm.btnF5.PerformClick()
+            Assert.Equal("伝票No", frm.grdMain.Columns("DEN_NO").HeaderText)
+            Assert.Equal("入金額", frm.grdMain.Columns("KIN").HeaderText)
+            Assert.False(frm.grdMain.Columns("DATA_NO").Visible)
+            '入金合計表: 並べ替えキー(請求先・入金日)と金額
+            frm.cboJoken.SelectedIndex = 3
+            frm.txtSeqskCd.Text = "TLU02T"
+            frm.btnF5.PerformClick()
+            Assert.Equal("請求先", frm.grdMain.Columns("KEY1_CD").HeaderText)
+            Assert.Equal("入金日", frm.grdMain.Columns("KEY2_CD").HeaderText)
+            Assert.Equal("入金額", frm.grdMain.Columns("TARGET_KIN").HeaderText)
+            Assert.False(frm.grdMain.Columns("KEY_KEI_FL").Visible)
+            Assert.False(frm.grdMain.Columns("KEY3_CD").Visible)
+        End Using
+    End Sub
+
 End Class

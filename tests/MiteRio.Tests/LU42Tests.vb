@@ -129,4 +129,28 @@ Public Class LU42Tests
         Assert.Equal("", MDL_LU42_Main.m_joken.JokenNm)
     End Sub
 
+    <Fact>
+    Public Sub The_screen_lists_the_total_keys_by_name_and_heads_their_columns_with_it()
+        Using frm As New FRM_LU42_001
+            frm.Show()
+            frm.cmbTaisyoDen.SelectedIndex = MDL_LU42_001.enmDenpyo.Uri
+            Assert.Equal("なし", CStr(frm.cmbSyukei1.Items(MDL_LU42_001.enmSyukei_Uri.Nasi)))
+            Assert.Equal("得意先", CStr(frm.cmbSyukei1.Items(MDL_LU42_001.enmSyukei_Uri.Toksk)))
+            Assert.Equal("商品分類１", CStr(frm.cmbSyukei2.Items(MDL_LU42_001.enmSyukei_Uri.HinBnr1)))
+            frm.cmbSyukei1.SelectedIndex = MDL_LU42_001.enmSyukei_Uri.Toksk
+            frm.txtDenYmdFr.Text = "20991201"
+            frm.txtDenYmdTo.Text = "20991231"
+            frm.txtOutputItem.Text = "純売上額"
+            MDL_LU42_Main.m_joken.JigyouCd = ""
+            frm.btnSearch.PerformClick()
+            With frm.dgvMain.Columns
+                Assert.Equal("得意先", .Item("SYUKEI_CD1").HeaderText)
+                Assert.True(.Item("SYUKEI_NM1").Visible)
+                Assert.False(.Item("SYUKEI_CD2").Visible)
+                Assert.False(.Item("KEI_FL").Visible)
+                Assert.Equal("純売上額", .Item("純売上額").HeaderText)
+            End With
+        End Using
+    End Sub
+
 End Class

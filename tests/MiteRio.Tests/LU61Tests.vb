@@ -108,4 +108,23 @@ Public Class LU61Tests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub F5_heads_the_target_and_best_lists_with_their_names()
+        Using f As New FRM_LU61_001
+            f.Show()
+            f.txtKikan.Text = "20240515"
+            f.txtJigyouCd.Text = C_JIGYOU
+            f.btnF5.PerformClick()
+            '各タブを開いたときに表の列ができる
+            For Each tab As TabPage In f.tabMain.TabPages
+                f.tabMain.SelectedTab = tab
+                Application.DoEvents()
+            Next
+            Assert.Equal("部課", f.dgvMoku.Columns("BUKA_CD").HeaderText)
+            Assert.Equal("得意先", f.dgvTokBest.Columns("TOKSK_RM").HeaderText)
+            Assert.Equal("売上高(千円)", f.dgvHinBest.Columns("HIN_NEN_KIN").HeaderText)
+            Assert.Equal("粗利(千円)", f.dgvTanBest.Columns("ARARI").HeaderText)
+        End Using
+    End Sub
+
 End Class
