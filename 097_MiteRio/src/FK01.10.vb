@@ -13,7 +13,7 @@ Partial Public Module FK01
     Private Const SW_RESTORE As Integer = 9
 
     ''' <summary>
-    ''' 会社マスタから会社名を取得する
+    ''' 会社マスタから会社名、会社略名を取得する
     ''' </summary>
     ''' <param name="PO_ErrMsg">失敗の場合、エラーメッセージが設定される</param>
     ''' <returns>0:正常 それ以外:異常</returns>
@@ -22,7 +22,7 @@ Partial Public Module FK01
         Dim typErrInfo As Com01Def.Com01Err
         Try
             PO_ErrMsg = ""
-            typErrInfo = gcnnMain.ExecuteAdapter("SELECT KAISYA_NM FROM M02_KAISYA WHERE KAISYA_CD = @KAISYA_CD", ds, "", _
+            typErrInfo = gcnnMain.ExecuteAdapter("SELECT KAISYA_NM, KAISYA_RM FROM M02_KAISYA WHERE KAISYA_CD = @KAISYA_CD", ds, "", _
                                                  New SqlParameter() {New SqlParameter("@KAISYA_CD", gstrKaiCd)})
             If typErrInfo = Com01Def.Com01Err.Inv Then
                 PO_ErrMsg = "会社マスタにデータがありません。(会社コード：" & gstrKaiCd & ")"
@@ -32,6 +32,7 @@ Partial Public Module FK01
                 Return -255
             End If
             gstrKaiMei = Trim(ds.Tables(0).Rows(0).Item("KAISYA_NM").ToString)
+            gstrKaiRyk = Trim(ds.Tables(0).Rows(0).Item("KAISYA_RM").ToString)
             Return 0
         Catch ex As Exception
             PO_ErrMsg = ex.Message

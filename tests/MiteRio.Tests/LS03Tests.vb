@@ -97,4 +97,28 @@ Public Class LS03Tests
         Assert.True(MDL_LS03_001.SetDefaultJoken(j, "存在しない条件", msg) < 0)
     End Sub
 
+    <Fact>
+    Public Sub Printing_shows_the_company_short_name_in_the_header_and_the_grand_total()
+        'FK01_Initialize が会社マスタから会社略名を読む
+        Dim msg As String = ""
+        Assert.True(FK01.FK01_SetKaisyaNm(msg) = 0, msg)
+        Dim fileNm As String = IO.Path.Combine(IO.Path.GetTempPath(), "VBReport", "仕入明細表.xlsx")
+        If IO.File.Exists(fileNm) Then IO.File.Delete(fileNm)
+        Using closer As Timer = ReportOutput.CloseMessageBoxes(), layout As New ProgramLayout("LS03", "仕入明細表"), frm As New FRM_LS03_001
+            frm.Show()
+            frm.txtDenYmdFr.Text = "20240501"
+            frm.txtDenYmdTo.Text = "20240531"
+            frm.txtSirskCd.Text = "LS03SIR"
+            frm.btnSearch.PerformClick()
+            frm.chkPreview.Checked = False
+            Dim jobs As Integer = ReportOutput.PrintJobCount()
+            frm.btnF10.PerformClick()
+            Assert.True(ReportOutput.WaitPrintJob(jobs))
+        End Using
+        Dim cells As List(Of String) = ReportOutput.CellTexts(fileNm)
+        Assert.Contains("LS03品3", cells)
+        Assert.Contains("見手理尾", cells)
+        Assert.Contains("見手理尾 計", cells)
+    End Sub
+
 End Class

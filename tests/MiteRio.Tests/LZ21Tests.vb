@@ -127,9 +127,12 @@ Public Class LZ21Tests
     End Function
 
     <Fact>
-    Public Sub Search_shows_the_list_and_print_writes_the_report()
+    Public Sub Search_shows_the_list_and_print_writes_the_report_with_the_company_total()
         FK01.gstrXlsDirNm = IO.Path.Combine(ProgramRunner.RootDir, "Xls")
-        FK01.gstrKaiRyk = "テスト会社"     'FK01_Initialize が会社マスタから置く(総計行の見出し)
+        'FK01_Initialize が会社マスタから会社名と会社略名を読む(総計行の見出しは会社略名)
+        Dim msg As String = ""
+        Assert.True(FK01.FK01_SetKaisyaNm(msg) = 0, msg)
+        Assert.Equal("見手理尾", FK01.gstrKaiRyk)
         MDL_LZ21_Main.m_Joken.Initialize()
         Using frm As New FRM_LZ21_001
             'btnSearch_Click と同じ手順: 画面の条件 → GetZanItiranData → ShowData
@@ -150,21 +153,20 @@ Public Class LZ21Tests
             Assert.Contains("TLZ21A", codes)
             Assert.Contains("TLZ21B", codes)
 
-            '印刷(F10): PrintCommon が帳票を作る
+            '印刷(F10): プレビューなしでプリンタへ
             Dim fileNm As String = IO.Path.Combine(IO.Path.GetTempPath(), "VBReport", "商品損益一覧表.xlsx")
             If IO.File.Exists(fileNm) Then IO.File.Delete(fileNm)
-            Dim args As Object() = {False, ""}
-            Assert.True(Invoke(frm, "PrintCommon", args) = 0, CStr(args(1)))
-            Using pkg As New OfficeOpenXml.ExcelPackage(New IO.FileInfo(fileNm))
-                Dim ws = pkg.Workbook.Worksheets(1)
-                Dim vals As New List(Of String)
-                For Each c In ws.Cells(1, 1, 60, 12)
-                    If c.Value IsNot Nothing Then vals.Add(CStr(c.Value))
-                Next
-                Assert.Contains("TLZ21A", vals)
-                Assert.Contains("テスト品B", vals)
-                Assert.Contains("800", vals)
+            frm.chkPreview.Checked = False
+            Dim jobs As Integer = ReportOutput.PrintJobCount()
+            Using ReportOutput.CloseMessageBoxes()
+                frm.GetType().GetMethod("SubF10Syori", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, Nothing)
             End Using
+            Assert.True(ReportOutput.WaitPrintJob(jobs))
+            Dim vals As List(Of String) = ReportOutput.CellTexts(fileNm)
+            Assert.Contains("TLZ21A", vals)
+            Assert.Contains("テスト品B", vals)
+            Assert.Contains("800", vals)
+            Assert.Contains("見手理尾計", vals)
         End Using
     End Sub
 
