@@ -94,4 +94,35 @@ Public Class LS01Tests
         Assert.True(MDL_LS01_Main.m_curJoken.Hyoji_1.Count > 0)
     End Sub
 
+    <Fact>
+    Public Sub Print_and_Excel_output_write_the_order_lines_with_the_company_total()
+        'FK01_Initialize が会社マスタから会社略名を読む(見出しと総合計の行)
+        Dim msg As String = ""
+        Assert.True(FK01.FK01_SetKaisyaNm(msg) = 0, msg)
+        Dim fileNm As String = IO.Path.Combine(IO.Path.GetTempPath(), "VBReport", "発注明細表.xlsx")
+        If IO.File.Exists(fileNm) Then IO.File.Delete(fileNm)
+        Using closer As Timer = ReportOutput.CloseMessageBoxes(), layout As New ProgramLayout("LS01", "発注明細表"), frm As New FRM_LS01_001
+            frm.Show()
+            frm.txtDenYmdFr.Text = "19990101"
+            frm.txtDenYmdTo.Text = "19990131"
+            frm.txtSirskCd.Text = "LS01SIR"
+            frm.btnSearch.PerformClick()
+            frm.chkPreview.Checked = False
+            Dim jobs As Integer = ReportOutput.PrintJobCount()
+            frm.btnF10.PerformClick()
+            Assert.True(ReportOutput.WaitPrintJob(jobs))
+            Dim cells As List(Of String) = ReportOutput.CellTexts(fileNm)
+            Assert.Contains("98201", cells)
+            Assert.Contains("98202", cells)
+            Assert.Contains("見手理尾", cells)
+            Assert.Contains("見手理尾 計", cells)
+            Assert.Contains("15", cells)       '員数の合計
+            'エクセル(F11): 帳票を作ってから一覧をブックに書く
+            frm.btnF11.PerformClick()
+            Dim xls As List(Of String) = ReportOutput.CellTexts(ReportOutput.NewestXlsx(FK01.gstrMyTmpDirNm, frm.cboJoken.Text))
+            Assert.Contains("98201", xls)
+            Assert.Contains("98202", xls)
+        End Using
+    End Sub
+
 End Class
