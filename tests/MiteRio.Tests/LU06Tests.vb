@@ -82,4 +82,29 @@ Public Class LU06Tests
         Assert.True(JokenPersistence.SetDefaultJoken(j, "存在しない条件", msg) < 0)
     End Sub
 
+    <Fact>
+    Public Sub Print_and_Excel_output_write_the_order_lines_and_totals()
+        Dim fileNm As String = IO.Path.Combine(IO.Path.GetTempPath(), "VBReport", "受注明細表.xlsx")
+        If IO.File.Exists(fileNm) Then IO.File.Delete(fileNm)
+        Using closer As Timer = ReportOutput.CloseMessageBoxes(), layout As New ProgramLayout("LU06", "受注明細表"), frm As New OrderDetailForm
+            frm.Show()
+            frm.txtDenYmdFr.Text = "20240510"
+            frm.txtDenYmdTo.Text = "20240511"
+            frm.btnSearch.PerformClick()
+            frm.chkPreview.Checked = False
+            Dim jobs As Integer = ReportOutput.PrintJobCount()
+            frm.btnF10.PerformClick()
+            Assert.True(ReportOutput.WaitPrintJob(jobs))
+            Dim cells As List(Of String) = ReportOutput.CellTexts(fileNm)
+            Assert.Contains("LU06品1", cells)
+            Assert.Contains("LU06品3", cells)
+            Assert.Contains("見手理尾 計", cells)
+            Assert.Contains("1,980", cells)     '受注金額の総合計(1,100 + 550 + 330)
+            frm.btnF11.PerformClick()
+            Dim xls As List(Of String) = ReportOutput.CellTexts(ReportOutput.NewestXlsx(FK01.gstrMyTmpDirNm, frm.cboJoken.Text))
+            Assert.Contains("LU06品1", xls)
+            Assert.Contains("LU06品3", xls)
+        End Using
+    End Sub
+
 End Class
