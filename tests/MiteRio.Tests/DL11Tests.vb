@@ -68,4 +68,32 @@ Public Class DL11Tests
         Assert.Equal(0, DenFl(991100001))
     End Sub
 
+    <Fact>
+    Public Sub F10_prints_the_delivery_note_of_the_selected_slip_with_its_lines_and_total()
+        FK01.gcnnMain.RunSql("UPDATE D12_URI_BD SET LINE_NO = 1, HIN_NM1 = N'テスト丸鋼', INSU = 2, TANKA = 500, KIN = 1000, ZEIOFF = 1000 WHERE KAISYA_CD = '0001' AND DATA_NO = 991100001")
+        FK01.gcnnMain.RunSql("INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, HIN_NM1, INSU, TANKA, KIN, ZEIOFF) VALUES ('0001', 991100001, 2, 2, N'テスト角鋼', 1, 300, 300, 300)")
+        Dim fileNm As String = IO.Path.Combine(IO.Path.GetTempPath(), "VBReport", "納品書.xlsx")
+        If IO.File.Exists(fileNm) Then IO.File.Delete(fileNm)
+        Using closer As Timer = ReportOutput.CloseMessageBoxes(), layout As New ProgramLayout("DL11", "納品書"), frm As New DeliveryDocumentForm
+            frm.Show()
+            frm.rdoHakkoYet.Checked = True
+            frm.radKeijoAll.Checked = True
+            frm.txtDenNoFr.Text = "991100001"
+            frm.txtDenNoTo.Text = "991100003"
+            frm.btnSearch.PerformClick()
+            Assert.Equal(1, frm.spdBody_Sheet1.RowCount)
+            frm.btnAllChoose.PerformClick()
+            frm.chkPreview.Checked = False
+            Dim jobs As Integer = ReportOutput.PrintJobCount()
+            frm.btnF10.PerformClick()
+            Assert.True(ReportOutput.WaitPrintJob(jobs))
+        End Using
+        Dim cells As List(Of String) = ReportOutput.CellTexts(fileNm)
+        Assert.Contains("伝票No：991100001", cells)
+        Assert.Contains("テスト丸鋼", cells)
+        Assert.Contains("テスト角鋼", cells)
+        Assert.Contains("1,300", cells)     '税抜金額・合計金額
+        Assert.Equal(1, DenFl(991100001))
+    End Sub
+
 End Class

@@ -66,6 +66,7 @@ Public Class ProgramLayout
     Implements IDisposable
 
     Private ReadOnly m_old As String() = {FK01.gstrPgID, FK01.gstrPgNm, FK01.gstrXlsDirNm, FK01.gstrMyTmpDirNm, FK01.gstrMyPgIniFullPath, FK01.gstrMyIniFullPath}
+    Private ReadOnly m_oldAddParam As String() = FK01.gstrAddParam
 
     Public Sub New(ByVal PI_PgId As String, ByVal PI_PgNm As String)
         ProgramRunner.InitFK01()
@@ -75,6 +76,7 @@ Public Class ProgramLayout
         FK01.gstrMyTmpDirNm = Path.Combine(ProgramRunner.RootDir, "Temp")
         FK01.gstrMyPgIniFullPath = Path.Combine(ProgramRunner.RootDir, "Temp", PI_PgId & "Test.ini")
         FK01.gstrMyIniFullPath = Path.Combine(ProgramRunner.RootDir, "Temp", PI_PgId & "TestMain.ini")
+        FK01.gstrAddParam = New String() {""}      'メニューからの起動(追加パラメータなし)
         Directory.CreateDirectory(FK01.gstrMyTmpDirNm)
         'FK01_Initialize が会社マスタと運用設定から読む値(会社名・会社略名、決算年月日、処理年月)
         Dim msg As String = ""
@@ -90,6 +92,7 @@ Public Class ProgramLayout
         Next
         FK01.gstrPgID = m_old(0) : FK01.gstrPgNm = m_old(1) : FK01.gstrXlsDirNm = m_old(2)
         FK01.gstrMyTmpDirNm = m_old(3) : FK01.gstrMyPgIniFullPath = m_old(4) : FK01.gstrMyIniFullPath = m_old(5)
+        FK01.gstrAddParam = m_oldAddParam
     End Sub
 
 End Class
