@@ -410,7 +410,12 @@ Partial Public Class FRM_LU31_001
             Prev.SetDocument(XlsxReport1.GetDocument("得意先元帳"))
 
             '＊＊＊ プレビューフォームを表示
-            If chkPreview.Checked = True Then Prev.ShowDialog(Me)
+            If chkPreview.Checked = True Then
+                Prev.ShowDialog(Me)
+            Else
+                '＊＊＊ プレビューなしで印刷
+                Prev.PrintDirect()
+            End If
             Call Prev.Dispose()
             Prev = Nothing
 

@@ -72,4 +72,33 @@ Public Class LU31Tests
         Assert.Equal(0, Run(False).Rows.Count)
     End Sub
 
+    <Fact>
+    Public Sub Print_and_Excel_output_write_the_ledger_of_the_customer()
+        Dim fileNm As String = IO.Path.Combine(IO.Path.GetTempPath(), "VBReport", "得意先元帳.xlsx")
+        If IO.File.Exists(fileNm) Then IO.File.Delete(fileNm)
+        Using closer As Timer = ReportOutput.CloseMessageBoxes(), layout As New ProgramLayout("LU31", "得意先元帳"), frm As New FRM_LU31_001
+            frm.Show()
+            frm.txtKikanFr.Text = "20980101"
+            frm.txtKikanTo.Text = "20980131"
+            frm.chkToksk_Out.Checked = True
+            frm.chkUriKake.Checked = True
+            frm.txtTokskCdFr.Text = "TL31A"
+            frm.txtTokskCdTo.Text = "TL31A"
+            frm.btnSearch.PerformClick()
+            frm.chkPreview.Checked = False
+            Dim jobs As Integer = ReportOutput.PrintJobCount()
+            frm.btnF10.PerformClick()
+            Assert.True(ReportOutput.WaitPrintJob(jobs))
+            Dim cells As List(Of String) = ReportOutput.CellTexts(fileNm)
+            Assert.Contains("993101", cells)
+            Assert.Contains("993111", cells)
+            Assert.Contains("1,650", cells)      '入金額
+            Assert.Contains("TL31A", cells)
+            frm.btnF11.PerformClick()
+            Dim xls As List(Of String) = ReportOutput.CellTexts(ReportOutput.NewestXlsx(FK01.gstrMyTmpDirNm, "得意先元帳"))
+            Assert.Contains("993101", xls)
+            Assert.Contains("993111", xls)
+        End Using
+    End Sub
+
 End Class
