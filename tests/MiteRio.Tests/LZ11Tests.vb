@@ -45,4 +45,28 @@ Public Class LZ11Tests
         Assert.Equal(80D, CDec(r("ZEIOFF")))
     End Sub
 
+    <Fact>
+    Public Sub Print_and_Excel_output_write_the_stock_list_with_its_total()
+        Dim fileNm As String = IO.Path.Combine(IO.Path.GetTempPath(), "VBReport", "商品在庫一覧表.xlsx")
+        If IO.File.Exists(fileNm) Then IO.File.Delete(fileNm)
+        Using closer As Timer = ReportOutput.CloseMessageBoxes(), layout As New ProgramLayout("LZ11", "商品在庫一覧表"), frm As New FRM_LZ11_001
+            frm.Show()
+            frm.txtKijunYmd.Text = "20980131"
+            frm.txtHinCdFr.Text = "TLZ11HIN"
+            frm.txtHinCdTo.Text = "TLZ11HIN"
+            frm.btnSearch.PerformClick()
+            frm.chkPreview.Checked = False
+            Dim jobs As Integer = ReportOutput.PrintJobCount()
+            frm.btnF10.PerformClick()
+            Assert.True(ReportOutput.WaitPrintJob(jobs))
+            Dim cells As List(Of String) = ReportOutput.CellTexts(fileNm)
+            Assert.Contains("TLZ11HIN", cells)
+            Assert.Contains("会社：見手理尾", cells)
+            Assert.Equal(2, cells.Where(Function(c) c = "80").Count())     '品の金額と総合計
+            frm.btnF11.PerformClick()
+            Dim xls As List(Of String) = ReportOutput.CellTexts(ReportOutput.NewestXlsx(FK01.gstrMyTmpDirNm, "在庫一覧表"))
+            Assert.Contains("TLZ11HIN", xls)
+        End Using
+    End Sub
+
 End Class
