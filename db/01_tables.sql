@@ -5735,7 +5735,7 @@ CREATE TABLE WLZ13_ZAIKO (
     SUNPOU_3   numeric(15, 4) NULL DEFAULT 0,
     SUNPOU_4   numeric(15, 4) NULL DEFAULT 0,
     TEI_NAGASA numeric(15, 4) NULL DEFAULT 0,
-    HAZAI_FL   varchar(2) NULL DEFAULT '',
+    HAZAI_FL   nvarchar(4) NULL DEFAULT '',
     HIN_KBN1   varchar(1) NULL DEFAULT '',
     HIN_KBN2   varchar(1) NULL DEFAULT '',
     HIN_KBN3   varchar(1) NULL DEFAULT '',
