@@ -9,7 +9,6 @@ Public Class LZ13Tests
     Public Sub New()
         ProgramRunner.InitFK01()
         Cleanup()
-        '定尺長さ 0 だと端材区分が「指定なし」になり、WLZ13_ZAIKO.HAZAI_FL varchar(2) に入らない
         FK01.gcnnMain.RunSql("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, ZAIKO_YOUHI, LOT_FL, SUNPOU_4, HIN_KBN1, HIN_KBN2, HIN_KBN3, HIN_KBN4, HIN_KBN5) VALUES " &
                              "('0001', 'TLZ13HIN', N'テストLOT品', 1, 1, 1000, '', '', '', '', '')")
         FK01.gcnnMain.RunSql("INSERT INTO M50_SOUKO (KAISYA_CD, SOUKO_CD, SOUKO_NM, SOUKO_RM, JIGYOU_CD) VALUES ('0001', 'TZ13', N'テスト倉庫', N'テスト倉庫', '')")
@@ -25,9 +24,9 @@ Public Class LZ13Tests
     End Sub
 
     Private Sub Cleanup()
-        FK01.gcnnMain.RunSql("DELETE FROM R31_SOUKO_HIN WHERE KAISYA_CD = '0001' AND HIN_CD = 'TLZ13HIN'")
+        FK01.gcnnMain.RunSql("DELETE FROM R31_SOUKO_HIN WHERE KAISYA_CD = '0001' AND HIN_CD IN ('TLZ13HIN', 'TLZ13N', 'TLZ13T')")
         FK01.gcnnMain.RunSql("DELETE FROM R33_LOT WHERE KAISYA_CD = '0001' AND LOT_RENBAN BETWEEN 991301 AND 991303")
-        FK01.gcnnMain.RunSql("DELETE FROM M52_HIN WHERE KAISYA_CD = '0001' AND HIN_CD = 'TLZ13HIN'")
+        FK01.gcnnMain.RunSql("DELETE FROM M52_HIN WHERE KAISYA_CD = '0001' AND HIN_CD IN ('TLZ13HIN', 'TLZ13N', 'TLZ13T')")
         FK01.gcnnMain.RunSql("DELETE FROM M50_SOUKO WHERE KAISYA_CD = '0001' AND SOUKO_CD = 'TZ13'")
         FK01.gcnnMain.RunSql("DELETE FROM WLZ13_ZAIKO WHERE KAISYA_CD = '0001' AND TANID = '" & FK01.gstrTanmatu & "'")
     End Sub
@@ -65,6 +64,42 @@ Public Class LZ13Tests
     <Fact>
     Public Sub Jogai_All0_drops_the_lot_with_nothing_left()
         Assert.Equal(New String() {"TLZ13B"}, LotNos(True))
+    End Sub
+
+    <Fact>
+    Public Sub Search_print_and_Excel_list_items_with_and_without_a_standard_length()
+        '長さ指定なしの品(定尺長さ 0)と、定尺 4000 の品の定尺 2 本・端材 3 本
+        FK01.gcnnMain.RunSql("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, ZAIKO_YOUHI, LOT_FL, SUNPOU_4) VALUES " &
+                             "('0001', 'TLZ13N', N'長さ指定なし品', 1, 0, 0), ('0001', 'TLZ13T', N'定尺品', 1, 0, 4000)")
+        FK01.gcnnMain.RunSql("INSERT INTO R31_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD, SUNPOU_4, DEN_YMD, INOUT_YMD, DEN_BNR_CD, DATA_NO, MEI_SEQ, DENKU_CD, SUR, JUR) VALUES " &
+                             "('0001', 'TZ13', 'TLZ13N', 0, '20980105', '20980105', '1', 991311, 1, '110', 4, 40), " &
+                             "('0001', 'TZ13', 'TLZ13T', 4000, '20980106', '20980106', '1', 991312, 1, '110', 2, 20), " &
+                             "('0001', 'TZ13', 'TLZ13T', 2500, '20980107', '20980107', '1', 991313, 1, '110', 3, 30)")
+        Dim fileNm As String = IO.Path.Combine(IO.Path.GetTempPath(), "VBReport", "在庫照会.xlsx")
+        If IO.File.Exists(fileNm) Then IO.File.Delete(fileNm)
+        Using closer As Timer = ReportOutput.CloseMessageBoxes(), layout As New ProgramLayout("LZ13", "在庫照会"), frm As New FRM_LZ13_001
+            frm.Show()
+            frm.txtKikan.Text = "20980131"
+            frm.txtHinCdFr.Text = "TLZ13N"
+            frm.txtHinCdTo.Text = "TLZ13T"
+            frm.btnSearch.PerformClick()
+            Dim sh = frm.spdMain.ActiveSheet
+            Assert.Equal(New String() {"TLZ13N", "TLZ13T", "TLZ13T"},
+                         Enumerable.Range(0, sh.RowCount).Select(Function(r) CStr(sh.Cells(r, 0).Value)).Where(Function(c) c <> "").ToArray())
+            frm.chkPreview.Checked = False
+            Dim jobs As Integer = ReportOutput.PrintJobCount()
+            frm.btnF10.PerformClick()
+            Assert.True(ReportOutput.WaitPrintJob(jobs))
+            Dim cells As List(Of String) = ReportOutput.CellTexts(fileNm)
+            Assert.Contains("指定なし", cells)
+            Assert.Contains("定尺", cells)
+            Assert.Contains("端材", cells)
+            Assert.Equal(4, cells.Where(Function(c) c = "9").Count())      '倉庫計と合計の員数・有効在庫員数
+            frm.btnF11.PerformClick()
+            Dim xls As List(Of String) = ReportOutput.CellTexts(ReportOutput.NewestXlsx(FK01.gstrMyTmpDirNm, "在庫照会"))
+            Assert.Contains("TLZ13N", xls)
+            Assert.Equal(2, xls.Where(Function(c) c = "TLZ13T").Count())
+        End Using
     End Sub
 
 End Class
