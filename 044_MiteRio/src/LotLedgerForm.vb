@@ -16,7 +16,7 @@ Public Class LotLedgerForm
     Private Const C_STYLENAME_TANKA As String = "styTanka"
     Private Const C_STYLENAME_KIN As String = "styKin"
 
-    Private Const C_XLS_FMT_FILENM As String = "\SeldaFen_ListFmtLZ14_LOT台帳.xlsx"
+    Private Const C_XLS_FMT_FILENM As String = "\FkHb_ListFmtLZ14_LOT台帳.xlsx"
 
     ''' <summary>
     ''' This also serves as the message box caption and as the report and document name shared by
@@ -126,7 +126,7 @@ Public Class LotLedgerForm
 
             ' This template name is checked only in SubF11Syori, while PrintCommon checks
             ' C_XLS_FMT_FILENM. Excel output therefore needs both files present.
-            m_ExcelTemplateNm = "SeldaFen_ListFmt" & gstrPgID & "_" & gstrPgNm & ".xlsx"
+            m_ExcelTemplateNm = "FkHb_ListFmt" & gstrPgID & "_" & gstrPgNm & ".xlsx"
 
             m_Joken.Initialize()
 
@@ -1063,7 +1063,7 @@ Public Class LotLedgerForm
 
             'デザインファイルの存在チェック
             If Com05_CheckFileExist(gstrXlsDirNm & C_XLS_FMT_FILENM, False) <> 0 Then
-                PO_ErrMsg = "デザインファイルがありません" & vbCrLf & "(" & gstrXlsDirNm & "\" & "SeldaFen_ListFmtLZ14_LOT台帳.xlsx)"
+                PO_ErrMsg = "デザインファイルがありません" & vbCrLf & "(" & gstrXlsDirNm & "\" & "FkHb_ListFmtLZ14_LOT台帳.xlsx)"
                 Exit Try
             End If
 
