@@ -40,4 +40,28 @@ Public Class LZ63Tests
         Assert.Equal("テスト切断", CStr(ds.Tables(0).Rows(0)("DENKU_RM")).Trim)
     End Sub
 
+    <Fact>
+    Public Sub Print_and_Excel_output_write_the_cut_lines_and_totals()
+        Dim fileNm As String = IO.Path.Combine(IO.Path.GetTempPath(), "VBReport", "切断明細表.xlsx")
+        If IO.File.Exists(fileNm) Then IO.File.Delete(fileNm)
+        Using closer As Timer = ReportOutput.CloseMessageBoxes(), layout As New ProgramLayout("LZ63", "切断明細表"), frm As New CutDetailReportForm
+            frm.Show()
+            frm.txtDenYmdFr.Text = "20980101"
+            frm.txtDenYmdTo.Text = "20980104"
+            frm.btnSearch.PerformClick()
+            frm.chkPreview.Checked = False
+            Dim jobs As Integer = ReportOutput.PrintJobCount()
+            frm.btnF10.PerformClick()
+            Assert.True(ReportOutput.WaitPrintJob(jobs))
+            Dim cells As List(Of String) = ReportOutput.CellTexts(fileNm)
+            Assert.Contains("996311", cells)
+            Assert.Contains("996312", cells)
+            Assert.Contains("見手理尾 計", cells)
+            frm.btnF11.PerformClick()
+            Dim xls As List(Of String) = ReportOutput.CellTexts(ReportOutput.NewestXlsx(FK01.gstrMyTmpDirNm, frm.cboJoken.Text))
+            Assert.Contains("996311", xls)
+            Assert.Contains("996312", xls)
+        End Using
+    End Sub
+
 End Class
