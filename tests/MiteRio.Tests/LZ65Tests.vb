@@ -80,4 +80,28 @@ Public Class LZ65Tests
         Assert.True(ProcessingReportData.GetData(MDL_LZ65_Main.m_curJoken, ds, msg) = 0, msg)
         Assert.Equal(0, ds.Tables(0).Rows.Count)
     End Sub
+    <Fact>
+    Public Sub Print_and_Excel_output_write_the_processing_lines_and_totals()
+        Dim fileNm As String = IO.Path.Combine(IO.Path.GetTempPath(), "VBReport", "加工明細表.xlsx")
+        If IO.File.Exists(fileNm) Then IO.File.Delete(fileNm)
+        Using closer As Timer = ReportOutput.CloseMessageBoxes(), layout As New ProgramLayout("LZ65", "加工明細表"), frm As New ProcessingDetailForm
+            frm.Show()
+            frm.txtDenYmdFr.Text = "20260201"
+            frm.txtDenYmdTo.Text = "20260228"
+            frm.txtSirskCd.Text = "TLZ65S"
+            frm.btnSearch.PerformClick()
+            frm.chkPreview.Checked = False
+            Dim jobs As Integer = ReportOutput.PrintJobCount()
+            frm.btnF10.PerformClick()
+            Assert.True(ReportOutput.WaitPrintJob(jobs))
+            Dim cells As List(Of String) = ReportOutput.CellTexts(fileNm)
+            Assert.Contains("990651", cells)
+            Assert.Contains("テスト加工先", cells)
+            Assert.Contains("見手理尾 計", cells)
+            frm.btnF11.PerformClick()
+            Dim xls As List(Of String) = ReportOutput.CellTexts(ReportOutput.NewestXlsx(FK01.gstrMyTmpDirNm, frm.cboJoken.Text))
+            Assert.Contains("990651", xls)
+        End Using
+    End Sub
+
 End Class
