@@ -76,4 +76,41 @@ Public Class LZ31Tests
         Assert.Equal("LZ31HINA", CStr(dt.Rows(0)("HIN_CD")))
     End Sub
 
+    <Fact>
+    Public Sub Print_and_Excel_output_write_the_count_list_with_the_warehouse_total()
+        Dim fileNm As String = IO.Path.Combine(IO.Path.GetTempPath(), "VBReport", "棚卸リスト.xlsx")
+        If IO.File.Exists(fileNm) Then IO.File.Delete(fileNm)
+        FK01.gcnnMain.RunSql("INSERT INTO M50_SOUKO (KAISYA_CD, SOUKO_CD, SOUKO_NM, SOUKO_RM, JIGYOU_CD) VALUES ('0001', 'TZ31', N'テスト倉庫', N'テスト倉庫', '')")
+        Try
+            Using closer As Timer = ReportOutput.CloseMessageBoxes(), layout As New ProgramLayout("LZ31", "棚卸リスト"), frm As New FRM_LZ31_001
+                FK01.gunyZAIKO_KAISI_YMD = "20000101"
+                frm.Show()
+                frm.txtTanaYmd.Text = "20240531"
+                '倉庫コードを入れて次の項目へ(検証で倉庫名を引く)
+                frm.txtSoukoCd.Focus()
+                frm.txtSoukoCd.Text = "TZ31"
+                frm.txtHinCdFr.Focus()
+                frm.txtHinCdFr.Text = "LZ31HINA"
+                frm.txtHinCdTo.Text = "LZ31HINB"
+                frm.radLotFl_Nomal.Checked = True
+                frm.btnSearch.PerformClick()
+                frm.chkPreview.Checked = False
+                Dim jobs As Integer = ReportOutput.PrintJobCount()
+                frm.btnF10.PerformClick()
+                Assert.True(ReportOutput.WaitPrintJob(jobs))
+                Dim cells As List(Of String) = ReportOutput.CellTexts(fileNm)
+                Assert.Contains("LZ31HINA", cells)
+                Assert.Contains("LZ31HINB", cells)
+                Assert.Contains("0001 : 見手理尾", cells)
+                Assert.Contains("＊ テスト倉庫 計 ＊", cells)
+                frm.btnF11.PerformClick()
+                Dim xls As List(Of String) = ReportOutput.CellTexts(ReportOutput.NewestXlsx(FK01.gstrMyTmpDirNm, "棚卸"))
+                Assert.Contains("LZ31HINA", xls)
+                Assert.Contains("LZ31HINB", xls)
+            End Using
+        Finally
+            FK01.gcnnMain.RunSql("DELETE FROM M50_SOUKO WHERE KAISYA_CD = '0001' AND SOUKO_CD = 'TZ31'")
+        End Try
+    End Sub
+
 End Class
