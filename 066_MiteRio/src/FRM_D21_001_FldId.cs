@@ -44,7 +44,7 @@ namespace MiteRio
             SUNPO_D3 = KousaSunpou, KOUTAI_P3 = KousaSunpou_Kousa, KOUTAI_M3 = KousaSunpou_Kousa2,
             INSU_UNIT = Tani, SUNPO_L = FreeSunpou, KOUTAI_LP = FreeSunpou_Kousa, KOUTAI_LM = FreeSunpou_Kousa2,
             INSU = SuuRyou, SOUKO_CD = Nouki, CHOKU_KBN = JikaiNouki, NOUKI_YMD = NoukiYmd, KAKAKU_KBN = SiyouJyouken,
-            NOBE_LENG = BikouKataban, SURYO = KS_Kataban_Flg, MEMO = Tekiyou, GENKA_JYUNO = Tekiyou2,
+            NOBE_LENG = BikouKataban, SURYO = HtuInSuu, MEMO = Tekiyou, GENKA_JYUNO = Tekiyou2,
             KEISN_JYURYO = Sikimei_No, CHK_MARK = Genka_Flg, SYOHIN_KIND = Loss_Hinmei, ZEI_KBN = Loss_Tyuusi,
 
             // SpdInput_On_HinCd_Clear and the line inputs beside it (formerly SpOn_Col)
@@ -63,9 +63,9 @@ namespace MiteRio
             HMEI_SEQ = EigyouFl,        // 発注明細SEQ（明細の読込み・更新で行と明細を結ぶ）
 
             // SpdInput_On_Insu .. SpdInput_On_Kazei (formerly FKDef.emFK08Main1)
-            SHOHIN_CD = SejyutuCd, IRISU = SuuRyou, KOSU = KS_Kataban_Flg, JURYO = JuuRyou, TNK_KBN = SiyouJyouken,
-            SIR_TNK_P = Tanka, KNG = Kin, HTU_NAGASA = Nagasa, JUR_SET = MetukeTanka, JUR_KEI_FL = TaniJurKanriKbn,
-            JUR_HSU_FL = JurHasuKbn, NOUHIN_T = NouhinTaniSuu, ZEI_KBN_CD = HyoujunTanka, ZEI_P = KousaDenpyoNyuuryokuYN,
+            SHOHIN_CD = SejyutuCd, IRISU = FreeSunpou, KOSU = SuuRyou, JURYO = JuuRyou, TNK_KBN = SiyouJyouken,
+            SIR_TNK_P = Tanka, KNG = Kin, HTU_NAGASA = Nagasa, JUR_SET = HtuInSuu, JUR_KEI_FL = TaniJurKanriKbn,
+            JUR_HSU_FL = JurHasuKbn, NOUHIN_T = MetukeTanka, ZEI_KBN_CD = HyoujunTanka, ZEI_P = KousaDenpyoNyuuryokuYN,
             ZEI_KIN = HyoujunTanka, GOKEI = EigyouTanka,
         }
     }

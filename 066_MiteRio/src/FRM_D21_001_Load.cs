@@ -60,6 +60,7 @@ namespace MiteRio
         internal int InitForm(ref string PO_ErrMsg)
         {
             PO_ErrMsg = "";
+            if (SetShortcutsAll(ref PO_ErrMsg) != 0) return -255;
             var cnn = FK01.gcnnMain;
             m_clsHtu = new CLS_D21_Htu(ref cnn);
             m_clsJyu = new CLS_D06_Jyu(ref cnn);
@@ -107,7 +108,7 @@ namespace MiteRio
         {
             var t = new Dictionary<string, string>();
             string[] titles = { "削", "伝区", "入荷", "商品ｺｰﾄﾞ", "規格", "品名", "寸法1", "+", "-", "寸法2", "+", "-", "寸法3", "+", "-",
-                                "単位", "長さ", "+", "-", "員数", "重量", "倉庫", "倉庫名", "明細納期", "単価区分", "延長さ", "数量",
+                                "単位", "長さ", "+", "-", "員数", "重量", "倉庫", "倉庫名", "明細納期", "単価区分", "延長さ", "直送",
                                 "単価", "金額", "備考", "受注No", "受注行", "ﾁｪｯｸ", "品種", "税区分" };
             for (int i = 0; i < titles.Length; i++)
             {
@@ -248,7 +249,7 @@ namespace MiteRio
                 bd.KAZEI_RM = GetStr(row, fldId.ZEI_KBN);
                 bd.ZEIRIT = Conversions.ToInteger(GetDec(row, fldId.ZEI_P));
                 bd.HTU_NAGASA = GetDec(row, fldId.HTU_NAGASA);
-                bd.TANI_JUR = GetDec(row, fldId.JUR_SET);
+                bd.TANI_JUR = GetDec(row, fldId.TaniJur);
                 bd.Kei_JUR_KEI_FL = (FKDef.genmJurKeiFl)GetInt(row, fldId.JUR_KEI_FL);
                 bd.Hin_JUR_HSU_FL = (FKDef.genmJurHsuFl)GetInt(row, fldId.JUR_HSU_FL);
                 decimal zeioff = 0m, zei = 0m;

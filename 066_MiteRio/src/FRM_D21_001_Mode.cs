@@ -150,11 +150,14 @@ namespace MiteRio
             }
         }
 
-        // 明細行の追加（PI_RowPos の位置に新規行の初期値で１明細分を挿入）
+        // 明細行の追加（PI_RowPos の位置に新規行の初期値で１明細分を挿入し、伝区は現掛に合う初期伝区）
         private void SpdAddNewRow(int PI_RowPos)
         {
             var sheet = spd1_Main;
             SpdComm2.AddNewRow(ref m_SpdInfo, ref sheet, PI_RowPos, SpdComm2.cellBorderType.Meisai_Top, null);
+            SetStr(PI_RowPos, fldId.DENKU_CD, m_DenkuHtu[m_nInitDenkuIdx].DENKU_CD);
+            SetStr(PI_RowPos, fldId.DENKU_NA, m_DenkuHtu[m_nInitDenkuIdx].DENKU_RM);
+            SpdSetCellState_OneLine(PI_RowPos);
         }
 
         // 発注明細リストをスプレッドへ表示
@@ -197,11 +200,12 @@ namespace MiteRio
                     SetStr(row, fldId.HINSYU_CD, bd.HIN_SYU_CD);
                     SetDec(row, fldId.HTU_NAGASA, bd.HTU_NAGASA);
                     SetDec(row, fldId.ZEI_P, bd.ZEIRIT);
-                    SetDec(row, fldId.JUR_SET, bd.TANI_JUR);
+                    SetDec(row, fldId.TaniJur, bd.TANI_JUR);
                     SetInt(row, fldId.JUR_KEI_FL, (int)bd.Kei_JUR_KEI_FL);
                     SetInt(row, fldId.JUR_HSU_FL, (int)bd.Hin_JUR_HSU_FL);
                     SetInt(row, fldId.Idx, bd.LINE_NO);
                     SetInt(row, fldId.HMEI_SEQ, bd.HMEI_SEQ);
+                    SpdSetCellState_OneLine(row);
                     row += m_SpdInfo.DanSuu;
                 }
                 SpdAddNewRow(row);
@@ -393,6 +397,7 @@ namespace MiteRio
             string cd = GetStr(PI_FirstRow, fldId.DENKU_CD).Trim();
             int idx = FK07.FK07_GetDenkuIdx(ref m_DenkuHtu, cd);
             SetStr(PI_FirstRow, fldId.DENKU_NA, idx >= 0 ? m_DenkuHtu[idx].DENKU_RM : "");
+            SpdSetCellState_OneLine(PI_FirstRow);
             SpdInput_On_Kin(PI_FirstRow, PI_RefreshTotal);
         }
 
@@ -404,6 +409,13 @@ namespace MiteRio
             SetStr(PI_FirstRow, fldId.HINSYU_CD, PI_Hin.HIN_SYU_CD_HTU);
             SetInt(PI_FirstRow, fldId.JUR_KEI_FL, (int)PI_Hin.JUR_KEI_FL);
             SetStr(PI_FirstRow, fldId.KAKAKU_KBN, PI_Hin.G_TANKA_KBN);
+            SpdSetCellState_OneLine(PI_FirstRow);
+            // 行追加の時、最終行は行追加の新規データの行：そこへ商品が入れば次の新規行を足す
+            if (m_GamenKyoka.RowAdd && PI_FirstRow == spd1_Main.RowCount - m_SpdInfo.DanSuu)
+            {
+                SpdAddNewRow(spd1_Main.RowCount);
+                SpdReNumber();
+            }
             SpdInput_On_Insu(PI_FirstRow, PI_RefreshTotal);
         }
 

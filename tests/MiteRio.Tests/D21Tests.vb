@@ -3,9 +3,9 @@ Imports System.Windows.Forms
 Imports Xunit
 
 ''' <summary>
-''' D21 発注入力: 新規登録(２明細)・読込み(修正モードで表示)・修正・削除・複写(F10)と、必須項目の検査を、FRM_D21_001 の手順
-''' (Load → 仕入先で SubModeAdd_2 → 明細入力 → SubDataKousin、発注Noで FindHDataNo → SubModeEdit_2) のとおりに
-''' 呼ぶ(C# の private なので reflection で)。更新はバックグラウンドでなく同じスレッドで行う(SubDataKousin(False))。
+''' D21 発注入力: 新規登録(２明細)・読込み(修正モードで表示)・修正・削除・複写(F10)を、利用者の操作のとおりに行う
+''' (キーはフォームの KeyPreview と、フォーカスのあるコントロールの KeyDown へ、明細はセルのクリックから画面のエディターへ打ち込む)。
+''' 必須項目の検査は画面 → m_HtuNew、ErrCheck_2 を呼ぶ(C# の private なので reflection で)。
 ''' </summary>
 Public Class D21Tests
     Implements IDisposable
@@ -19,7 +19,7 @@ Public Class D21Tests
         FK01.gstrPgID = "D21"
         Cleanup()
         Seed("INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_NM1, SIRSK_RM, SIHSK_CD, SIYO_KBN, GENKAKE_FL) VALUES ('0001', '" & C_SIRSK & "', N'テスト発注先', N'テスト発注先', '" & C_SIRSK & "', 1, 1)")
-        Seed("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM) VALUES ('0001', 'TD21HINA', N'テスト品A'), ('0001', 'TD21HINB', N'テスト品B')")
+        Seed("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, SIYO_KBN) VALUES ('0001', 'TD21HINA', N'テスト品A', 1), ('0001', 'TD21HINB', N'テスト品B', 1)")
     End Sub
 
     Private Shared Sub Seed(ByVal PI_Sql As String)
@@ -49,10 +49,6 @@ Public Class D21Tests
         Return [Enum].Parse(f.GetType().GetNestedType("fldId", BindingFlags.NonPublic), name)
     End Function
 
-    Private Shared Function Mode(ByVal f As Form, ByVal name As String) As Object
-        Return [Enum].Parse(f.GetType().GetNestedType("MyMode", BindingFlags.NonPublic), name)
-    End Function
-
     Private Shared Function Scalar(ByVal PI_Sql As String) As Object
         Dim ds As New DataSet
         Assert.True(FK01.gcnnMain.ExecuteAdapter(PI_Sql, ds, "") = Com01Def.Com01Err.Ok, PI_Sql)
@@ -70,63 +66,131 @@ Public Class D21Tests
         CallForm(f, "SetDec", row, Fld(f, "KINGAKU"), insu * tanka)
     End Sub
 
+    ''' <summary>利用者の操作：明細のセルをクリック（スプレッドの MouseDown → EnterCell → 画面のエディター表示）</summary>
+    Private Shared Sub ClickCell(ByVal f As FRM_D21_001, ByVal row As Integer, ByVal fldName As String)
+        Dim info As Object = FieldOf(f, "m_SpdInfo")
+        Dim flds As Array = CType(info.GetType().GetField("Fld").GetValue(info), Array)
+        Dim fi As Object = flds.GetValue(CInt(Fld(f, fldName)))
+        Dim r As Integer = row + CInt(fi.GetType().GetField("Dan").GetValue(fi))
+        Dim c As Integer = CInt(fi.GetType().GetField("Retu").GetValue(fi))
+        Dim spd As FarPoint.Win.Spread.FpSpread = f.spd1
+        Dim sheet As FarPoint.Win.Spread.SheetView = CType(FieldOf(f, "spd1_Main"), FarPoint.Win.Spread.SheetView)
+        spd.ShowCell(0, 0, r, c, FarPoint.Win.Spread.VerticalPosition.Nearest, FarPoint.Win.Spread.HorizontalPosition.Nearest)
+        Dim rect As Drawing.Rectangle = SpdComm.GetCellRectangle(spd, sheet, r, c)
+        Dim e As New MouseEventArgs(MouseButtons.Left, 1, rect.Left + rect.Width \ 2, rect.Top + rect.Height \ 2, 0)
+        GetType(Control).GetMethod("OnMouseDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f.spd1, New Object() {e})
+        GetType(Control).GetMethod("OnMouseUp", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f.spd1, New Object() {e})
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>利用者の操作：フォーカスのあるコントロールに打ち込んでキーを押す（キーはフォームの KeyPreview、コントロールの KeyDown の順）</summary>
+    Private Shared Sub TypeAndPress(ByVal f As Form, ByVal txt As String, ByVal key As Keys)
+        Dim ctl As Control = f.ActiveControl
+        Do While TypeOf ctl Is ContainerControl AndAlso CType(ctl, ContainerControl).ActiveControl IsNot Nothing
+            ctl = CType(ctl, ContainerControl).ActiveControl
+        Loop
+        If txt IsNot Nothing Then ctl.Text = txt
+        Dim e As New KeyEventArgs(key)
+        GetType(Control).GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, New Object() {e})
+        If Not e.Handled Then GetType(Control).GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(ctl, New Object() {e})
+        Application.DoEvents()
+    End Sub
+
     Private Shared Function BgResult(ByVal f As Form) As String
         Dim bg As Object = FieldOf(f, "m_BgKousin")
         Return bg.GetType().GetField("Result").GetValue(bg).ToString() & " " & CStr(bg.GetType().GetField("ErrMsg").GetValue(bg))
     End Function
 
-    ''' <summary>更新前の検査（画面 → m_HtuNew、ErrCheck_2）が通ること。通らなければその文言で失敗させる。</summary>
-    Private Shared Sub AssertChecksPass(ByVal f As Form)
-        CallForm(f, "SetHtuFromScreen")
-        Dim args() As Object = {Nothing, -1, -1, ""}
-        Assert.True(CInt(CallForm(f, "ErrCheck_2", args)) = 0, CStr(args(3)))
+    ''' <summary>利用者の操作：明細１行を、セルをクリックしてエディターに打ち込み Enter（商品コード・員数・単価）</summary>
+    Private Shared Sub TypeLine(ByVal f As FRM_D21_001, ByVal row As Integer, ByVal hin As String, ByVal insu As String, ByVal tanka As String)
+        ClickCell(f, row, "SYOHIN_CD")
+        TypeAndPress(f, hin, Keys.Enter)
+        ClickCell(f, row, "INSU")
+        TypeAndPress(f, insu, Keys.Enter)
+        ClickCell(f, row, "TANKA")
+        TypeAndPress(f, tanka, Keys.Enter)
+    End Sub
+
+    ''' <summary>F5 登録：バックグラウンドの更新が終わり画面が戻るまで待つ</summary>
+    Private Shared Sub PressF5(ByVal f As FRM_D21_001)
+        TypeAndPress(f, Nothing, Keys.F5)
+        Dim t As DateTime = DateTime.Now
+        Do While (f.bgwKousin.IsBusy OrElse Not f.Enabled) AndAlso DateTime.Now < t.AddSeconds(30)
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>次に出る MessageBox に答える（削除の確認）</summary>
+    Private Shared Sub AnswerNextMessageBox(ByVal answer As DialogResult)
+        Dim tm As New Timer With {.Interval = 100}
+        AddHandler tm.Tick, Sub()
+                                For Each fm As Form In Application.OpenForms
+                                    If fm.GetType().Name.Contains("MessageBox") Then
+                                        tm.Stop()
+                                        fm.DialogResult = answer
+                                        Exit For
+                                    End If
+                                Next
+                            End Sub
+        tm.Start()
+    End Sub
+
+    ''' <summary>新規：仕入先を打って Enter、発注日・納入期日を Enter で進み、担当者、２明細を打ち込んで F5。発注Noを返す</summary>
+    Private Shared Function RegisterTwoLines(ByVal f As FRM_D21_001) As String
+        f.txtSirskCd.Focus()
+        TypeAndPress(f, C_SIRSK, Keys.Enter)
+        Assert.Equal("Add_2", FieldOf(f, "m_Mode").ToString())
+        Assert.Same(f.txtDenYmd, f.ActiveControl)
+        TypeAndPress(f, Nothing, Keys.Enter)
+        Assert.Same(f.txtNoukiYmd, f.ActiveControl)
+        TypeAndPress(f, f.txtDenYmd.Text, Keys.Enter)
+        f.txtTanCd.Focus()
+        TypeAndPress(f, ProgramRunner.C_TAN_CD, Keys.Enter)
+        TypeLine(f, 0, "TD21HINA", "2", "100")
+        Assert.Equal("テスト品A", CStr(CallForm(f, "GetStr", 0, Fld(f, "SYOHIN_NM"))).Trim())
+        Assert.Equal(200D, CDec(CallForm(f, "GetDec", 0, Fld(f, "KINGAKU"))))
+        TypeLine(f, 3, "TD21HINB", "3", "50")
+        PressF5(f)
+        Assert.StartsWith("Ok", BgResult(f))
+        Return CStr(Scalar("SELECT HTU_NO FROM D21_HTU_HD WHERE KAISYA_CD = '0001' AND SIRSK_CD = '" & C_SIRSK & "'")).Trim()
+    End Function
+
+    ''' <summary>F8 修正 / F9 削除：発注Noを打って Enter で伝票を表示</summary>
+    Private Shared Sub OpenSlip(ByVal f As FRM_D21_001, ByVal fKey As Keys, ByVal htuNo As String)
+        TypeAndPress(f, Nothing, fKey)
+        f.txtHtuNo.Focus()
+        TypeAndPress(f, htuNo, Keys.Enter)
     End Sub
 
     <Fact>
     Public Sub Slip_is_registered_read_back_changed_and_deleted()
         Using f As New FRM_D21_001()
             f.Show()
-            Assert.Equal("Add_1", FieldOf(f, "m_Mode").ToString())
+            Application.DoEvents()
+            Dim htuNo As String = RegisterTwoLines(f)
+            Dim hdataNo As Integer = CInt(Scalar("SELECT HDATA_NO FROM D21_HTU_HD WHERE KAISYA_CD = '0001' AND HTU_NO = '" & htuNo & "'"))
+            Dim sumSql As String = "SELECT SUM(KIN) FROM D22_HTU_BD WHERE KAISYA_CD = '0001' AND HDATA_NO = " & hdataNo & " AND HIN_CD LIKE 'TD21HIN%'"
+            Assert.Equal(350D, CDec(Scalar(sumSql)))
+            Assert.Equal(5D, CDec(Scalar("SELECT SUM(INSU) FROM D22_HTU_BD WHERE KAISYA_CD = '0001' AND HDATA_NO = " & hdataNo & " AND HIN_CD LIKE 'TD21HIN%'")))
 
-            '新規：仕入先を指定して明細入力へ、２明細を入力して更新
-            f.txtSirskCd.Text = C_SIRSK
-            CallForm(f, "txtSirskCd_Validated", f.txtSirskCd, EventArgs.Empty)
-            CallForm(f, "SubModeAdd_2")
-            Assert.Equal("Add_2", FieldOf(f, "m_Mode").ToString())
-            f.txtNoukiYmd.Text = f.txtDenYmd.Text
-            PutLine(f, 0, "TD21HINA", 2D, 100D)
-            Dim danSuu As Integer = 3
-            CallForm(f, "SpdAddNewRow", danSuu)
-            PutLine(f, danSuu, "TD21HINB", 3D, 50D)
-            f.txtTanCd.Text = ProgramRunner.C_TAN_CD
-            AssertChecksPass(f)
-            Assert.Equal(0, CInt(CallForm(f, "SubDataKousin", False)))
-            Assert.StartsWith("Ok", BgResult(f))
-            Dim hdataNo As Integer = CInt(Scalar("SELECT HDATA_NO FROM D21_HTU_HD WHERE KAISYA_CD = '0001' AND SIRSK_CD = '" & C_SIRSK & "'"))
-            Dim htuNo As String = CStr(Scalar("SELECT HTU_NO FROM D21_HTU_HD WHERE KAISYA_CD = '0001' AND HDATA_NO = " & hdataNo)).Trim()
-            Assert.Equal(350D, CDec(Scalar("SELECT SUM(KIN) FROM D22_HTU_BD WHERE KAISYA_CD = '0001' AND HDATA_NO = " & hdataNo & " AND HIN_CD LIKE 'TD21HIN%'")))
-
-            '修正：発注Noで読み込んで表示、１行目の員数を変えて更新
-            CallForm(f, "SubModeEdit_1", Mode(f, "Edit_1"))
-            f.txtHtuNo.Text = htuNo
-            Dim args() As Object = {htuNo, ""}
-            Assert.True(CInt(CallForm(f, "FindHDataNo", args)) = 0, CStr(args(1)))
-            CallForm(f, "SubModeEdit_2", Mode(f, "Edit_2"))
+            '修正：発注Noで読み込んで表示、１行目の員数を打ち直して更新
+            OpenSlip(f, Keys.F8, htuNo)
             Assert.Equal("Edit_2", FieldOf(f, "m_Mode").ToString())
             Assert.Equal("TD21HINA", CStr(CallForm(f, "GetStr", 0, Fld(f, "SYOHIN_CD"))).Trim())
-            Assert.Equal("TD21HINB", CStr(CallForm(f, "GetStr", danSuu, Fld(f, "SYOHIN_CD"))).Trim())
-            PutLine(f, 0, "TD21HINA", 5D, 100D)
-            AssertChecksPass(f)
-            Assert.Equal(0, CInt(CallForm(f, "SubDataKousin", False)))
+            Assert.Equal("TD21HINB", CStr(CallForm(f, "GetStr", 3, Fld(f, "SYOHIN_CD"))).Trim())
+            ClickCell(f, 0, "INSU")
+            TypeAndPress(f, "5", Keys.Enter)
+            PressF5(f)
             Assert.StartsWith("Ok", BgResult(f))
-            Assert.Equal(650D, CDec(Scalar("SELECT SUM(KIN) FROM D22_HTU_BD WHERE KAISYA_CD = '0001' AND HDATA_NO = " & hdataNo & " AND HIN_CD LIKE 'TD21HIN%'")))
+            Assert.Equal(650D, CDec(Scalar(sumSql)))
 
-            '削除
-            CallForm(f, "SubModeEdit_1", Mode(f, "Delete_1"))
-            f.txtHtuNo.Text = htuNo
-            Assert.True(CInt(CallForm(f, "FindHDataNo", args)) = 0, CStr(args(1)))
-            CallForm(f, "SubModeEdit_2", Mode(f, "Delete_2"))
-            Assert.Equal(0, CInt(CallForm(f, "SubDataKousin", False)))
+            '削除：発注Noで表示して F5、確認に「はい」
+            OpenSlip(f, Keys.F9, htuNo)
+            Assert.Equal("Delete_2", FieldOf(f, "m_Mode").ToString())
+            AnswerNextMessageBox(DialogResult.Yes)
+            PressF5(f)
             Assert.StartsWith("Ok", BgResult(f))
             Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM D21_HTU_HD WHERE KAISYA_CD = '0001' AND HDATA_NO = " & hdataNo)))
         End Using
@@ -136,29 +200,16 @@ Public Class D21Tests
     Public Sub Slip_is_copied_to_a_new_slip()
         Using f As New FRM_D21_001()
             f.Show()
-            f.txtSirskCd.Text = C_SIRSK
-            CallForm(f, "txtSirskCd_Validated", f.txtSirskCd, EventArgs.Empty)
-            CallForm(f, "SubModeAdd_2")
-            f.txtNoukiYmd.Text = f.txtDenYmd.Text
-            PutLine(f, 0, "TD21HINA", 2D, 100D)
-            CallForm(f, "SpdAddNewRow", 3)
-            PutLine(f, 3, "TD21HINB", 3D, 50D)
-            f.txtTanCd.Text = ProgramRunner.C_TAN_CD
-            Assert.Equal(0, CInt(CallForm(f, "SubDataKousin", False)))
-            Dim htuNo As String = CStr(Scalar("SELECT HTU_NO FROM D21_HTU_HD WHERE KAISYA_CD = '0001' AND SIRSK_CD = '" & C_SIRSK & "'")).Trim()
+            Application.DoEvents()
+            Dim htuNo As String = RegisterTwoLines(f)
 
-            '複写：発注Noで表示して F10、新しい発注Noの新規伝票として更新
-            CallForm(f, "SubModeEdit_1", Mode(f, "Edit_1"))
-            f.txtHtuNo.Text = htuNo
-            Dim args() As Object = {htuNo, ""}
-            Assert.True(CInt(CallForm(f, "FindHDataNo", args)) = 0, CStr(args(1)))
-            CallForm(f, "SubModeEdit_2", Mode(f, "Edit_2"))
-            CallForm(f, "SubF10Syori")
+            '複写：発注Noで表示して F10、新しい発注Noの新規伝票として F5
+            OpenSlip(f, Keys.F8, htuNo)
+            TypeAndPress(f, Nothing, Keys.F10)
             Assert.Equal("Add_2", FieldOf(f, "m_Mode").ToString())
             Assert.NotEqual(htuNo, f.txtHtuNo.Text.Trim())
             Assert.Equal(0, CInt(CallForm(f, "GetInt", 3, Fld(f, "HMEI_SEQ"))))
-            AssertChecksPass(f)
-            Assert.Equal(0, CInt(CallForm(f, "SubDataKousin", False)))
+            PressF5(f)
             Assert.StartsWith("Ok", BgResult(f))
             Dim sql As String = "SELECT B.HIN_CD, B.KIN FROM D22_HTU_BD AS B JOIN D21_HTU_HD AS H ON H.KAISYA_CD = B.KAISYA_CD AND H.HDATA_NO = B.HDATA_NO" &
                 " WHERE H.KAISYA_CD = '0001' AND H.SIRSK_CD = '" & C_SIRSK & "' AND H.HTU_NO <> '" & htuNo & "' AND B.HIN_CD LIKE 'TD21HIN%' ORDER BY B.LINE_NO"
