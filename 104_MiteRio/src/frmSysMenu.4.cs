@@ -510,10 +510,10 @@ namespace MiteRio
             this.ToolStripMenuItem_OP_WebReport = new System.Windows.Forms.ToolStripMenuItem();
             this.ToolStrip_F92 = new System.Windows.Forms.ToolStripMenuItem();
             this.ToolStrip_F93 = new System.Windows.Forms.ToolStripMenuItem();
-            this.pnlInfo = new System.Windows.Forms.Panel();
+            this.pnlInfo = new MiteRio.FoldingPanel();
             this.lblTitleOsirase = new System.Windows.Forms.Label();
             this.pnlInfoMain = new System.Windows.Forms.Panel();
-            this.pnlDoc = new System.Windows.Forms.Panel();
+            this.pnlDoc = new MiteRio.FoldingPanel();
             this.TabTyouhyou = new System.Windows.Forms.TabControl();
             this.TabPageTyohyoUri = new System.Windows.Forms.TabPage();
             this.lblUriDoc_22 = new System.Windows.Forms.LinkLabel();
