@@ -1,19 +1,30 @@
+Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
 ''' <summary>
 ''' メインメニュー(frmSysMenu): 管理帳票ボタンで帳票パネルを開閉し、処理会社の選択でメニューの大きさが保たれること。
 ''' 画面は表示して、X の報告(ウィンドウの位置・大きさ)を受け取るまで待ってから操作する。
+''' 会社の選択は FK01/FK02 の会社・担当者・運用の値を入れ替えるので、テストの後に元へ戻す。
 ''' </summary>
 Public Class MenuTests
     Implements IDisposable
 
+    Private ReadOnly m_saved As New Dictionary(Of FieldInfo, Object)
+
     Public Sub New()
         ProgramRunner.InitFK01()
+        For Each t As Type In {GetType(FK01), GetType(FK02)}
+            For Each fi As FieldInfo In t.GetFields(BindingFlags.Public Or BindingFlags.Static)
+                If Not fi.IsInitOnly AndAlso Not fi.IsLiteral Then m_saved(fi) = fi.GetValue(Nothing)
+            Next
+        Next
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        ProgramRunner.InitFK01()
+        For Each kv As KeyValuePair(Of FieldInfo, Object) In m_saved
+            kv.Key.SetValue(Nothing, kv.Value)
+        Next
     End Sub
 
     ''' <summary>画面のイベントを一時処理する(表示後の X の報告を受け取る)</summary>
