@@ -2691,12 +2691,15 @@ Public Module FK02
             rstrSQL += " TN.BUKA_CD, "
             rstrSQL += " TN.PASS, "
             rstrSQL += " IsNull(BK.BUKA_RM, '') AS BUKA_RM, "
-            ' The office comes from the department row, not from the staff row. Both joins are
-            ' LEFT and wrapped in IsNull, so a staff member without a department still comes back,
-            ' with empty department and office fields.
+            ' The office comes from the department row, not from the staff row, and the warehouse
+            ' from the office row. The joins are LEFT and wrapped in IsNull, so a staff member
+            ' without a department still comes back, with empty department, office and warehouse
+            ' fields.
             rstrSQL += " IsNull(BK.JIGYOU_CD, '') AS JIGYOU_CD, "
             rstrSQL += " IsNull(JG.JIGYOU_NM, '') AS JIGYOU_NM, "
-            rstrSQL += " IsNull(JG.JIGYOU_RM, '') AS JIGYOU_RM "
+            rstrSQL += " IsNull(JG.JIGYOU_RM, '') AS JIGYOU_RM, "
+            rstrSQL += " IsNull(SO.SOUKO_CD, '') AS SOUKO_CD, "
+            rstrSQL += " IsNull(SO.SOUKO_RM, '') AS SOUKO_RM "
             rstrSQL += "FROM"
             rstrSQL += " M29_TANTO AS TN "
             rstrSQL += " LEFT JOIN M28_BUKA AS BK ON "
@@ -2707,6 +2710,9 @@ Public Module FK02
             ' resolved.
             rstrSQL += " JG.JIGYOU_CD = BK.JIGYOU_CD AND "
             rstrSQL += " JG.KAISYA_CD = BK.KAISYA_CD "
+            rstrSQL += " LEFT JOIN M50_SOUKO AS SO ON "
+            rstrSQL += " SO.SOUKO_CD = JG.SOUKO_CD AND "
+            rstrSQL += " SO.KAISYA_CD = JG.KAISYA_CD "
             rstrSQL += "WHERE"
             If PI_ShowDisp = False Then
                 rstrSQL += " TN.TAN_CD = '" & Replace(PI_TanCd, "'", "''") & "' AND"
@@ -2754,6 +2760,8 @@ Public Module FK02
                     .JIGYOU_CD = CStr(rdtsFK02List.Tables(0).Rows(0).Item("JIGYOU_CD")).Trim()
                     .JIGYOU_NM = CStr(rdtsFK02List.Tables(0).Rows(0).Item("JIGYOU_NM")).Trim()
                     .JIGYOU_RM = CStr(rdtsFK02List.Tables(0).Rows(0).Item("JIGYOU_RM")).Trim()
+                    .SOUKO_CD = CStr(rdtsFK02List.Tables(0).Rows(0).Item("SOUKO_CD")).Trim()
+                    .SOUKO_RM = CStr(rdtsFK02List.Tables(0).Rows(0).Item("SOUKO_RM")).Trim()
                     .PASS = CStr(rdtsFK02List.Tables(0).Rows(0).Item("PASS")).Trim()
                 End With
                 rdtsFK02List.Dispose()
