@@ -71,7 +71,11 @@ namespace GrapeCity.Win.Editors
             if (control == null) return;
             if (!_map.ContainsKey(control))
             {
-                control.KeyDown += OnControlKeyDown;
+                // An editor runs its shortcuts itself once all of its KeyDown handlers have run (EditBase.OnKeyDown):
+                // the order of the handlers can change (VB adds a form's Handles again when a WithEvents control is
+                // passed ByRef), and a handler added here would then run before them.
+                if (control is EditBase) ((EditBase)control).Shortcuts.Add(this);
+                else control.KeyDown += OnControlKeyDown;
                 control.Disposed += OnControlDisposed;
             }
             _map[control] = shortcuts ?? new ShortcutCollection();
@@ -88,10 +92,11 @@ namespace GrapeCity.Win.Editors
         {
             var c = (Control)sender;
             c.KeyDown -= OnControlKeyDown;
+            if (c is EditBase) ((EditBase)c).Shortcuts.Remove(this);
             _map.Remove(c);
         }
 
-        private void OnControlKeyDown(object sender, KeyEventArgs e)
+        internal void OnControlKeyDown(object sender, KeyEventArgs e)
         {
             if (e.Handled) return;
             var control = sender as Control;
