@@ -135,7 +135,7 @@ Partial Public Class FRM_D11_001
                         End With
                     End If
 
-                Case fldId.KAZEI_RM ''課税区分を表示する
+                Case fldId.DENKU_RM ''伝区を表示する
                     If wwCellEditable = True Then
                         ' The loop below only hides items and never shows any, so it has to run
                         ' after this call, which sets the starting visibility from GENKAKE_FL.
@@ -257,7 +257,7 @@ Partial Public Class FRM_D11_001
                         m_curEditor = txtEditorStr_Cd
                     End If
 
-                Case fldId.SUR '数量を表示する
+                Case fldId.INSU '数量を表示する
                     If wwCellEditable = True Then
                         With txtEditorNum
                             ' Range is plus or minus 9,999,999. The seven input digits match the
@@ -415,7 +415,7 @@ Partial Public Class FRM_D11_001
 
                 Case fldId.SOUKO_CD   ' 店所CD
                     If wwCellEditable = True Then
-                        With txtEditorStr_Cd
+                        With txtEditorStr_Nm
 
                             .MaxLength = 14
                             .ContentAlignment = ContentAlignment.MiddleLeft
@@ -431,7 +431,7 @@ Partial Public Class FRM_D11_001
                             End If
                             .AutoCompleteMode = Windows.Forms.AutoCompleteMode.None
                         End With
-                        m_curEditor = txtEditorStr_Cd
+                        m_curEditor = txtEditorStr_Nm
                     End If
 
                 Case fldId.HIN_SYU_RM   '商品種別

@@ -263,8 +263,8 @@ Partial Public Class FRM_D11_001
 
                 ' Newest date and then highest DATA_NO come first, so index 0 is the default when
                 ' no choice is made.
-                .OrderBy = "UH.DEN_YMD DESC, " &
-                                "UH.DATA_NO DESC"
+                .OrderBy = "D11.DEN_YMD DESC, " &
+                                "D11.DATA_NO DESC"
 
             End With
 

@@ -567,7 +567,7 @@ Partial Public Class FRM_D11_001
                             .DenNo_To = txtDenNo.Text
                             ' Newest slip date first, then highest DATA_NO, so index 0 is the
                             ' latest slip when several share one number.
-                            .OrderBy = "UH.DEN_YMD DESC, UH.DATA_NO DESC"
+                            .OrderBy = "D11.DEN_YMD DESC, D11.DATA_NO DESC"
                         End With
 
                         intRet = m_clsUri.GetDenpyoLst(lstUriHd, strMsg, True)
