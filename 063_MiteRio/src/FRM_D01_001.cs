@@ -544,14 +544,14 @@ namespace MiteRio
 							With_1.ValueAsNewRow = 0m;
 							break;
 
-						case (int)FRM_D01_001.fldId.saibaiTanka:  // 原単価
+						case (int)FRM_D01_001.fldId.jyuKingaku1:  // 見積単価
 							With_1.Retu = 18;
 							With_1.Dan = 1;
 							With_1.CellStyleNm = C_STYLENAME_TANKA;
 							With_1.ValueAsNewRow = 0m;
 							break;
 
-						case (int)FRM_D01_001.fldId.jyuKingaku1:  // 受注金額
+						case (int)FRM_D01_001.fldId.saibaiTanka:  // 見積原価
 							With_1.Retu = 19;
 							With_1.Dan = 0;
 							With_1.CellStyleNm = C_STYLENAME_KIN;
