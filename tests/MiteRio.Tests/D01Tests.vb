@@ -20,6 +20,7 @@ Public Class D01Tests
         Dim msg As String = ""
         Assert.True(FK01.FK01_GetUnyoInfoComm(msg) = 0, msg)
         FK01.gstrPgID = "D01"
+        FK01.glngKyokaKbn = FK01.GC_KENGEN_MASK_ALL
         Cleanup()
         '採番(見積 C)の現在値を控え、Dispose で戻す
         Dim ds As DataSet = Nothing
@@ -27,7 +28,7 @@ Public Class D01Tests
         m_C03DataNo = CInt(ds.Tables(0).Rows(0)("DATA_NO"))
         m_C03EiqNo = CInt(ds.Tables(0).Rows(0)("EIQ_NO"))
         FK01.gcnnMain.RunSql("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, SEQSK_CD, EIG_TNT_CD, SIYO_KBN) VALUES ('0001', '" & C_TOKSK & "', N'テスト得意先', N'テスト', '" & C_TOKSK & "', '9999', 1)")
-        FK01.gcnnMain.RunSql("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM) VALUES ('0001', 'TD01HINA', N'D01品A'), ('0001', 'TD01HINB', N'D01品B')")
+        FK01.gcnnMain.RunSql("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, SIYO_KBN, TANKA_KBN, G_TANKA_KBN) VALUES ('0001', 'TD01HINA', N'D01品A', 1, 'P', 'P'), ('0001', 'TD01HINB', N'D01品B', 1, 'P', 'P')")
         m_cls = New CLS_D01_Mit(FK01.gcnnMain)
     End Sub
 
@@ -130,15 +131,37 @@ Public Class D01Tests
         Return ds.Tables(0).Rows(0)(0)
     End Function
 
-    ''' <summary>明細１行（伝区は新しい行の初期値）：商品コード・品名・員数と見積数量・単価・金額</summary>
-    Private Shared Sub PutLine(ByVal f As FRM_D01_001, ByVal row As Integer, ByVal hinNm As String, ByVal sur As Decimal, ByVal tanka As Decimal)
-        CallForm(f, "SetS", f.spd1_Main, row, Nested(f, "fldId", "HIN_CD"), If(hinNm.EndsWith("A"), "TD01HINA", "TD01HINB"))
-        CallForm(f, "SetS", f.spd1_Main, row, Nested(f, "fldId", "HIN_NM1"), hinNm)
-        CallForm(f, "SetD", f.spd1_Main, row, Nested(f, "fldId", "INSU"), sur)
-        CallForm(f, "SetD", f.spd1_Main, row, Nested(f, "fldId", "SUR"), sur)
-        CallForm(f, "SetD", f.spd1_Main, row, Nested(f, "fldId", "TANKA"), tanka)
-        CallForm(f, "SetD", f.spd1_Main, row, Nested(f, "fldId", "KIN"), sur * tanka)
-        CallForm(f, "RefreshTotal", -1)   '明細入力の後と同じく合計を取り直す
+    ''' <summary>明細(先頭行 row)で、見出し PI_Head の下のセル(見出しの段と列)</summary>
+    Private Shared Function CellUnder(ByVal f As FRM_D01_001, ByVal row As Integer, ByVal PI_Head As String) As Integer()
+        Dim hd As FarPoint.Win.Spread.ColumnHeader = f.spd1_Main.ColumnHeader
+        For r As Integer = 0 To hd.RowCount - 1
+            For c As Integer = 0 To f.spd1_Main.ColumnCount - 1
+                If CStr(hd.Cells.Get(r, c).Value) = PI_Head Then Return {row + r, c}
+            Next
+        Next
+        Throw New Xunit.Sdk.XunitException("見出し " & PI_Head & " がない")
+    End Function
+
+    ''' <summary>見出し PI_Head の下のセルをクリックし、出たエディタに PI_Text を打って Enter</summary>
+    Private Shared Sub TypeUnder(ByVal f As FRM_D01_001, ByVal row As Integer, ByVal PI_Head As String, ByVal PI_Text As String)
+        Dim c() As Integer = CellUnder(f, row, PI_Head)
+        CallForm(f, "spd1_CellClick", f.spd1, New FarPoint.Win.Spread.CellClickEventArgs(Nothing, c(0), c(1), 0, 0, MouseButtons.Left, False, False))
+        Dim ed As Control = CType(FieldOf(f, "m_curEditor"), Control)
+        Assert.True(ed IsNot Nothing, PI_Head & " にエディタが出ない")
+        If TypeOf ed Is GrapeCity.Win.Editors.GcNumber Then
+            CType(ed, GrapeCity.Win.Editors.GcNumber).Value = CDec(PI_Text)
+        Else
+            ed.Text = PI_Text
+        End If
+        GetType(Control).GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(ed, {New KeyEventArgs(Keys.Enter)})
+    End Sub
+
+    ''' <summary>明細１行を利用者と同じくセルに打つ（伝区は新しい行の初期値）：商品コード、員数、見積単価、見積原価</summary>
+    Private Shared Sub PutLine(ByVal f As FRM_D01_001, ByVal row As Integer, ByVal hinCd As String, ByVal insu As Decimal, ByVal tanka As Decimal, ByVal genka As Decimal)
+        TypeUnder(f, row, "商品コード", hinCd)
+        TypeUnder(f, row, "員数", CStr(insu))
+        TypeUnder(f, row, "見積単価", CStr(tanka))
+        TypeUnder(f, row, "見積原価", CStr(genka))
     End Sub
 
     ''' <summary>画面の更新処理を呼び、バックグラウンド更新の終わり（RunWorkerCompleted → SubAfterKousinBtn）まで画面のメッセージを回す</summary>
@@ -164,9 +187,27 @@ Public Class D01Tests
         Assert.Equal(mode2, FieldOf(f, "m_Mode").ToString())
     End Sub
 
+    ''' <summary>画面が開く MessageBox を「いいえ」で閉じ、その文を残す（閉じなければテストが止まる）</summary>
+    Private Shared Function CloseMessageBoxes(ByVal PO_Texts As List(Of String)) As Timer
+        Dim tm As New Timer With {.Interval = 100}
+        AddHandler tm.Tick, Sub()
+                                For Each fm As Form In Application.OpenForms
+                                    If fm.Visible AndAlso fm.GetType().Name.Contains("MessageBox") AndAlso fm.DialogResult = DialogResult.None Then
+                                        Dim fi As FieldInfo = fm.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+                                        PO_Texts.Add(If(fi Is Nothing, fm.Text, CStr(fi.GetValue(fm))))
+                                        fm.DialogResult = DialogResult.No
+                                        Exit For
+                                    End If
+                                Next
+                            End Sub
+        tm.Start()
+        Return tm
+    End Function
+
     <Fact>
     Public Sub Form_registers_shows_changes_and_deletes_a_quotation()
-        Using f As New FRM_D01_001()
+        Dim msgs As New List(Of String)
+        Using tm As Timer = CloseMessageBoxes(msgs), f As New FRM_D01_001()
             f.Show()
             Assert.Equal("Add_1", FieldOf(f, "m_Mode").ToString())
             Const danSuu As Integer = 3
@@ -179,23 +220,27 @@ Public Class D01Tests
             Assert.Equal("テスト得意先", f.txtTokskNm1.Text)
             CallForm(f, "SubModeAdd_2")
             Assert.Equal("Add_2", FieldOf(f, "m_Mode").ToString())
-            PutLine(f, 0, "D01品A", 2D, 1500D)
-            CallForm(f, "SpdAddNewRow", danSuu)      '入力行に書くと次の入力行が足される（CellUpdateFromEditor）
-            CallForm(f, "SpdAddNewRow", 2 * danSuu)
-            PutLine(f, danSuu, "D01品B", 1D, 800D)
+            PutLine(f, 0, "TD01HINA", 2D, 1500D, 1000D)
+            PutLine(f, danSuu, "TD01HINB", 1D, 800D, 500D)
             Assert.Equal("Ok ", Kousin(f, "SubDataInsert"))
+            Assert.Empty(msgs)
             Assert.Equal("Add_1", FieldOf(f, "m_Mode").ToString())
             Dim mitNo As String = CStr(Scalar("SELECT MIT_NO FROM D01_MIT_HD WHERE KAISYA_CD = '0001' AND TOKSK_CD = '" & C_TOKSK & "'")).Trim()
             Dim mdataNo As Integer = CInt(Scalar("SELECT MDATA_NO FROM D01_MIT_HD WHERE KAISYA_CD = '0001' AND TOKSK_CD = '" & C_TOKSK & "'"))
             Assert.Equal(2, CInt(Scalar("SELECT COUNT(*)" & w)))
             Assert.Equal(3800D, CDec(Scalar("SELECT SUM(KIN)" & w)))
+            '見積単価の下に打った単価が金額に、見積原価の下に打った原価が GENKA に
+            Assert.Equal(1500D, CDec(Scalar("SELECT TANKA" & w & " AND HIN_CD = 'TD01HINA'")))
+            Assert.Equal(3000D, CDec(Scalar("SELECT KIN" & w & " AND HIN_CD = 'TD01HINA'")))
+            Assert.Equal(1000D, CDec(Scalar("SELECT GENKA" & w & " AND HIN_CD = 'TD01HINA'")))
 
             '修正：見積Noで読み込み → ２行目の単価を変えて更新
             OpenMit(f, "Edit_1", "Edit_2", mitNo)
             Assert.Equal("D01品A", CStr(CallForm(f, "GetS", 0, Nested(f, "fldId", "HIN_NM1"))).Trim())
+            Assert.Equal(500D, CDec(CallForm(f, "GetD", danSuu, Nested(f, "fldId", "GENKA"))))
             Assert.Equal(800D, CDec(CallForm(f, "GetD", danSuu, Nested(f, "fldId", "TANKA"))))
             Assert.Equal(3800D, CDec(f.lblInpKinSum.Text))
-            PutLine(f, danSuu, "D01品B", 1D, 1000D)
+            TypeUnder(f, danSuu, "見積単価", "1000")
             Assert.Equal("Ok ", Kousin(f, "SubDataUpdate"))
             Assert.Equal(2, CInt(Scalar("SELECT COUNT(*)" & w)))
             Assert.Equal(4000D, CDec(Scalar("SELECT SUM(KIN)" & w)))
