@@ -706,6 +706,13 @@ Module VoucherDeleter
                 strSQL.AppendLine("LEFT JOIN WC30_DEL_DENPYO AS WK ON ")
                 strSQL.AppendLine("WK.DEN_BNR_CD ='3' AND  ")
                 strSQL.AppendLine("WK.DATA_NO = SHA.DATA_NO AND  ")
+                Select Case strTableName(i)
+                    Case "R21_SIRSHA",
+                         "R22_SIHA"
+                        ' Ledger rows of other kinds sharing the payment number are kept by this
+                        ' kind filter.
+                        strSQL.AppendLine("SHA.DEN_BNR_CD ='3' AND  ")
+                End Select
                 strSQL.AppendLine("WK.KAISYA_CD = '" & SqlQuote(gstrKaiCd) & "' ")
                 strSQL.AppendLine("WHERE  ")
                 strSQL.AppendLine("WK.DATA_NO IS NOT NULL AND  ")

@@ -32,6 +32,10 @@ Public Class C30Tests
         For Each t As String In {"D71_NYUKN_HD", "D72_NYUKN_BD"}
             FK01.gcnnMain.RunSql("DELETE FROM " & t & " WHERE KAISYA_CD = '0001' AND DATA_NO IN (990311, 990312)")
         Next
+        FK01.gcnnMain.RunSql("DELETE FROM M64_SIHSK_ZAN WHERE KAISYA_CD = '0001' AND SIHSK_CD = 'TC30S'")
+        For Each t As String In {"D81_SHA_HD", "R21_SIRSHA"}
+            FK01.gcnnMain.RunSql("DELETE FROM " & t & " WHERE KAISYA_CD = '0001' AND DATA_NO = 990321")
+        Next
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -59,6 +63,20 @@ Public Class C30Tests
         Assert.Equal(0, Count("SELECT COUNT(*) FROM D71_NYUKN_HD WHERE KAISYA_CD = '0001' AND DATA_NO = 990311"))
         Assert.Equal(0, Count("SELECT COUNT(*) FROM D72_NYUKN_BD WHERE KAISYA_CD = '0001' AND DATA_NO = 990311"))
         Assert.Equal(1, Count("SELECT COUNT(*) FROM D71_NYUKN_HD WHERE KAISYA_CD = '0001' AND DATA_NO = 990312"))
+    End Sub
+
+    <Fact>
+    Public Sub Payment_delete_keeps_purchase_ledger_rows_sharing_its_data_number()
+        '支払と仕入は別の採番なので、同じデータNoの仕入の累計(伝票分類 1)が残る
+        FK01.gcnnMain.RunSql("INSERT INTO M64_SIHSK_ZAN (KAISYA_CD, SIHSK_CD, ST_SHZN_YMD) VALUES ('0001', 'TC30S', '20250228')")
+        FK01.gcnnMain.RunSql("INSERT INTO D81_SHA_HD (KAISYA_CD, DATA_NO, DEN_YMD, SIHSK_CD, SIME_YMD) VALUES ('0001', 990321, '20250110', 'TC30S', '20250131')")
+        FK01.gcnnMain.RunSql("INSERT INTO R21_SIRSHA (KAISYA_CD, SIHSK_CD, DEN_BNR_CD, DATA_NO, ZEIOFF) VALUES " &
+                             "('0001', 'TC30S', '3', 990321, -5000), ('0001', 'TC30S', '1', 990321, 10000)")
+        Dim msg As String = ""
+        Assert.True(VoucherDeleter.DelDenpyo("支払", msg) = 0, msg)
+        Assert.Equal(0, Count("SELECT COUNT(*) FROM D81_SHA_HD WHERE KAISYA_CD = '0001' AND DATA_NO = 990321"))
+        Assert.Equal(0, Count("SELECT COUNT(*) FROM R21_SIRSHA WHERE KAISYA_CD = '0001' AND DATA_NO = 990321 AND DEN_BNR_CD = '3'"))
+        Assert.Equal(1, Count("SELECT COUNT(*) FROM R21_SIRSHA WHERE KAISYA_CD = '0001' AND DATA_NO = 990321 AND DEN_BNR_CD = '1'"))
     End Sub
 
 End Class
