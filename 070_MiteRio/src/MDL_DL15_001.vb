@@ -295,8 +295,7 @@ Module MDL_DL15_001
                         ' The progress window is closed before the preview opens, so it does not
                         ' stay in front of the dialog. Errors while closing it are ignored.
                         If Not m_frmSyori Is Nothing Then
-                            Dim guiHandle As IntPtr = PI_OwnerForm.Handle
-                            FK01_FncToTopGamen(guiHandle, "")
+                            If PI_OwnerForm IsNot Nothing Then FK01_FncToTopGamen(PI_OwnerForm.Handle, "")
                             m_frmSyori.Close()
                             m_frmSyori = Nothing
                         End If
@@ -342,8 +341,7 @@ Module MDL_DL15_001
 
             Try
                 If Not m_frmSyori Is Nothing Then
-                    Dim guiHandle As IntPtr = PI_OwnerForm.Handle
-                    FK01_FncToTopGamen(guiHandle, "")
+                    If PI_OwnerForm IsNot Nothing Then FK01_FncToTopGamen(PI_OwnerForm.Handle, "")
                     m_frmSyori.Close()
                     m_frmSyori = Nothing
                 End If
