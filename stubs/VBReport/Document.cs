@@ -284,7 +284,8 @@ namespace AdvanceSoftware.VBReport
                     float size = Math.Max(1f, cell.Size * scale);
                     if (overFit) size = Math.Min(size, Math.Max(1f, PdfWriter.FitSize(cell.Text, size, rect.Width - 2)));
                     format.Alignment = cell.Align;
-                    using (var font = new Font(FontFamily.GenericSansSerif, size, cell.Bold ? System.Drawing.FontStyle.Bold : System.Drawing.FontStyle.Regular, GraphicsUnit.Point))
+                    // World unit: the size is in the page's points, under the printer's PageUnit Point and the viewer's transform
+                    using (var font = new Font(FontFamily.GenericSansSerif, size, cell.Bold ? System.Drawing.FontStyle.Bold : System.Drawing.FontStyle.Regular, GraphicsUnit.World))
                     using (var brush = new SolidBrush(cell.Fore))
                         g.DrawString(cell.Text, font, brush, rect, format);
                 }

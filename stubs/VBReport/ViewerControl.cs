@@ -222,9 +222,9 @@ namespace AdvanceSoftware.VBReport
                 base.OnPaint(e);
                 PageSlice slice = Viewer?.CurrentSlice;
                 if (slice == null) return;
-                e.Graphics.PageUnit = GraphicsUnit.Point;
-                // Points to pixels is 96/72 at 100%; the page transform scales further by the zoom.
-                e.Graphics.ScaleTransform(Viewer.PixelsPerPoint * 72f / e.Graphics.DpiX, Viewer.PixelsPerPoint * 72f / e.Graphics.DpiY);
+                // Points to pixels (96/72 at 100%, times the zoom) by the world transform; the page unit stays Pixel:
+                // under PageUnit Point, Mono's libgdiplus puts DrawString's text outside its cell on a 96 dpi screen.
+                e.Graphics.ScaleTransform(Viewer.PixelsPerPoint, Viewer.PixelsPerPoint);
                 PageRenderer.Draw(e.Graphics, slice, 28f, 28f, Viewer._document?.OverFit ?? false);
             }
         }

@@ -64,4 +64,37 @@ Public Class LZ63Tests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub Preview_shows_the_report_text_on_its_page()
+        Using layout As New ProgramLayout("LZ63", "切断明細表"), frm As New CutDetailReportForm
+            frm.Show()
+            frm.txtDenYmdFr.Text = "20980101"
+            frm.txtDenYmdTo.Text = "20980104"
+            frm.btnSearch.PerformClick()
+            '既定のプレビュー: ビューアの頁(プレビュー画面 > ビューア > スクロール枠 > 頁)を絵に描いて閉じる
+            Dim bmp As Bitmap = Nothing
+            Dim tm As New Timer With {.Interval = 200}
+            AddHandler tm.Tick, Sub()
+                                    For Each fm As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                        If TypeOf fm Is FRM_COM01_Preview AndAlso fm.Visible Then
+                                            tm.Stop()
+                                            Dim page As Control = fm.Controls(0).Controls(0).Controls(0)
+                                            bmp = New Bitmap(page.Width, page.Height)
+                                            page.DrawToBitmap(bmp, New Rectangle(0, 0, page.Width, page.Height))
+                                            fm.Close()
+                                            Exit For
+                                        End If
+                                    Next
+                                End Sub
+            tm.Start()
+            frm.btnF10.PerformClick()
+            tm.Stop()
+            Assert.NotNull(bmp)
+            '表題・会社名の行(罫線の表の最初の線より上)に字がある
+            Dim ink As Func(Of Integer, Integer) = Function(y) Enumerable.Range(0, bmp.Width).Count(Function(x) bmp.GetPixel(x, y).GetBrightness() < 0.5F)
+            Dim firstRule As Integer = Enumerable.Range(0, bmp.Height).First(Function(y) ink(y) > bmp.Width \ 4)
+            Assert.True(Enumerable.Range(0, firstRule).Sum(ink) > 20)
+        End Using
+    End Sub
+
 End Class
