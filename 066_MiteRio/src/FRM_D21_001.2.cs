@@ -249,8 +249,9 @@ namespace MiteRio
                         {
                             if (wkCellLock)
                             {
+                                // 倉庫のキー操作・検索（txtEditorStr_Nm_KeyDown、CellUpdateFromEditor の 21）は txtEditorStr_Nm を読む
                                 {
-                                    var withBlock3 = txtEditorStr_Cd;
+                                    var withBlock3 = txtEditorStr_Nm;
                                     withBlock3.MaxLength = 20;
                                     withBlock3.ContentAlignment = ContentAlignment.MiddleLeft;
                                     withBlock3.AllowSpace = GrapeCity.Win.Editors.AllowSpace.None;
@@ -267,7 +268,7 @@ namespace MiteRio
                                     }
                                 }
 
-                                m_curEditor = txtEditorStr_Cd;
+                                m_curEditor = txtEditorStr_Nm;
                             }
                             break;
                         }

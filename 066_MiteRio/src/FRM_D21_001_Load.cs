@@ -252,6 +252,7 @@ namespace MiteRio
                 bd.TANI_JUR = GetDec(row, fldId.TaniJur);
                 bd.Kei_JUR_KEI_FL = (FKDef.genmJurKeiFl)GetInt(row, fldId.JUR_KEI_FL);
                 bd.Hin_JUR_HSU_FL = (FKDef.genmJurHsuFl)GetInt(row, fldId.JUR_HSU_FL);
+                bd.Hin_ZAIKO_YOUHI = (FKDef.genmZaikoYouhi)GetInt(row, fldId.ZaikoYouhi);
                 decimal zeioff = 0m, zei = 0m;
                 AutoCalc_LineZei(bd.KIN, m_Target.TAX_PROC_FL, m_Sirsk.TAX_HSU_FL, bd.ZEIRIT, ref zeioff, ref zei);
                 bd.ZEIOFF = zeioff;
@@ -295,6 +296,7 @@ namespace MiteRio
                 SetHtuFromScreen();
                 if (ErrCheck_2(ref focusCtl, ref errRow, ref errCol, ref msg) != 0)
                 {
+                    Enabled = true;     // ErrCheck_2 leaves the form disabled after each of its Yes/No questions
                     if (msg != "") MessageBox.Show(msg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
                     if (focusCtl != null && focusCtl.Enabled) focusCtl.Focus();
                     return -1;

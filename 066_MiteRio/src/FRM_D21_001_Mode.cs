@@ -203,6 +203,7 @@ namespace MiteRio
                     SetDec(row, fldId.TaniJur, bd.TANI_JUR);
                     SetInt(row, fldId.JUR_KEI_FL, (int)bd.Kei_JUR_KEI_FL);
                     SetInt(row, fldId.JUR_HSU_FL, (int)bd.Hin_JUR_HSU_FL);
+                    SetInt(row, fldId.ZaikoYouhi, (int)bd.Hin_ZAIKO_YOUHI);
                     SetInt(row, fldId.Idx, bd.LINE_NO);
                     SetInt(row, fldId.HMEI_SEQ, bd.HMEI_SEQ);
                     SpdSetCellState_OneLine(row);
@@ -409,6 +410,15 @@ namespace MiteRio
             SetStr(PI_FirstRow, fldId.HINSYU_CD, PI_Hin.HIN_SYU_CD_HTU);
             SetInt(PI_FirstRow, fldId.JUR_KEI_FL, (int)PI_Hin.JUR_KEI_FL);
             SetStr(PI_FirstRow, fldId.KAKAKU_KBN, PI_Hin.G_TANKA_KBN);
+            SetInt(PI_FirstRow, fldId.ZaikoYouhi, PI_Hin.ZAIKO_YOUHI);
+            // 在庫品の発注・値引には担当者の事業所の倉庫を初期値にする（加工ありはロット管理品を除く：D31 と同じ）
+            string denku = GetStr(PI_FirstRow, fldId.DENKU_CD).Trim();
+            if (FK01.gunyUSE_SOUKO == FKDef.genmKyokaKbn.Ari && PI_Hin.ZAIKO_YOUHI == 1 && (denku == "010" || denku == "020" || denku == "012" || denku == "022")
+                && (m_Target.KAKOU_FL == FKDef.genmKakouFl.Sir || PI_Hin.LOT_FL == FKDef.genmLotFl.Normal))
+            {
+                SetStr(PI_FirstRow, fldId.SOUKO_CD, m_Tanto.SOUKO_CD);
+                SetStr(PI_FirstRow, fldId.CHOKU_KBN, m_Tanto.SOUKO_RM);
+            }
             SpdSetCellState_OneLine(PI_FirstRow);
             // 行追加の時、最終行は行追加の新規データの行：そこへ商品が入れば次の新規行を足す
             if (m_GamenKyoka.RowAdd && PI_FirstRow == spd1_Main.RowCount - m_SpdInfo.DanSuu)

@@ -31,6 +31,7 @@ Public Class D21Tests
         FK01.gcnnMain.RunSql("DELETE FROM D21_HTU_HD WHERE KAISYA_CD = '0001' AND SIRSK_CD = '" & C_SIRSK & "'")
         FK01.gcnnMain.RunSql("DELETE FROM M52_HIN WHERE KAISYA_CD = '0001' AND HIN_CD IN ('TD21HINA', 'TD21HINB')")
         FK01.gcnnMain.RunSql("DELETE FROM M42_SIRSK WHERE KAISYA_CD = '0001' AND SIRSK_CD = '" & C_SIRSK & "'")
+        FK01.gcnnMain.RunSql("DELETE FROM M50_SOUKO WHERE KAISYA_CD = '0001' AND SOUKO_CD = 'TD21'")
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -237,6 +238,49 @@ Public Class D21Tests
             Dim args() As Object = {Nothing, -1, -1, ""}
             Assert.NotEqual(0, CInt(CallForm(f, "ErrCheck_2", args)))
             Assert.Equal("担当者を入力して下さい。", CStr(args(3)))
+        End Using
+    End Sub
+
+    ''' <summary>在庫品（在庫要否＝要）の明細：倉庫なしの F5 は断られ、倉庫セルに打った倉庫が倉庫名を出して保存され、読込みで戻る</summary>
+    <Fact>
+    Public Sub Stock_line_needs_and_keeps_its_warehouse()
+        Seed("INSERT INTO M50_SOUKO (KAISYA_CD, SOUKO_CD, SOUKO_NM, SOUKO_RM, JIGYOU_CD, SIYO_KBN) VALUES ('0001', 'TD21', N'テスト倉庫', N'テスト倉庫', '01', 1)")
+        Seed("UPDATE M52_HIN SET ZAIKO_YOUHI = 1 WHERE KAISYA_CD = '0001' AND HIN_CD = 'TD21HINA'")
+        Dim msgs As New List(Of String)
+        Using tm As New Timer With {.Interval = 100}, f As New FRM_D21_001()
+            AddHandler tm.Tick, Sub()
+                                    For Each fm As Form In Application.OpenForms
+                                        If fm.Visible AndAlso fm.GetType().Name.Contains("MessageBox") AndAlso fm.DialogResult = DialogResult.None Then
+                                            msgs.Add(CStr(fm.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(fm)))
+                                            fm.DialogResult = DialogResult.Yes
+                                            Exit For
+                                        End If
+                                    Next
+                                End Sub
+            f.Show()
+            Application.DoEvents()
+            tm.Start()
+            f.txtSirskCd.Focus()
+            TypeAndPress(f, C_SIRSK, Keys.Enter)
+            TypeAndPress(f, Nothing, Keys.Enter)
+            TypeAndPress(f, f.txtDenYmd.Text, Keys.Enter)
+            f.txtTanCd.Focus()
+            TypeAndPress(f, ProgramRunner.C_TAN_CD, Keys.Enter)
+            TypeLine(f, 0, "TD21HINA", "2", "100")
+            PressF5(f)
+            Assert.Contains("この明細の商品は在庫管理要否＝要、直送区分＝OFFのため、倉庫を入力して下さい。", msgs)
+            Assert.Equal("Add_2", FieldOf(f, "m_Mode").ToString())
+
+            ClickCell(f, 0, "SOUKO_CD")
+            TypeAndPress(f, "TD21", Keys.Enter)
+            Assert.Equal("テスト倉庫", CStr(CallForm(f, "GetStr", 0, Fld(f, "CHOKU_KBN"))).Trim())
+            PressF5(f)
+            Assert.StartsWith("Ok", BgResult(f))
+            Dim htuNo As String = CStr(Scalar("SELECT HTU_NO FROM D21_HTU_HD WHERE KAISYA_CD = '0001' AND SIRSK_CD = '" & C_SIRSK & "'")).Trim()
+            Assert.Equal("TD21", CStr(Scalar("SELECT B.SOUKO_CD FROM D22_HTU_BD AS B JOIN D21_HTU_HD AS H ON H.KAISYA_CD = B.KAISYA_CD AND H.HDATA_NO = B.HDATA_NO WHERE H.KAISYA_CD = '0001' AND H.HTU_NO = '" & htuNo & "'")).Trim())
+
+            OpenSlip(f, Keys.F8, htuNo)
+            Assert.Equal("TD21", CStr(CallForm(f, "GetStr", 0, Fld(f, "SOUKO_CD"))).Trim())
         End Using
     End Sub
 End Class
