@@ -545,7 +545,7 @@ Partial Public Class FRM_D61_001
             End If
 
             ' When the immediate slip is started, simultaneous ordering is not offered here.
-            If m_nSokudenType <> enmSokudenType.PrdLst Then
+            If m_nSokudenType = enmSokudenType.PrdLst Then
                 bIsKicked = Sokuden_Mit(strErrMsg)
                 If bIsKicked Then Exit Try
             End If

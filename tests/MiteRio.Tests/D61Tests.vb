@@ -371,4 +371,67 @@ Public Class D61Tests
             Assert.Equal(2, CType(FieldOf(f, "spd1_Main"), FarPoint.Win.Spread.SheetView).RowCount)
         End Using
     End Sub
+    ''' <summary>この out/ の FkHb_DL61.exe を「生産即伝」で動かしているプロセス(コマンドラインは /proc から)</summary>
+    Private Shared Function Dl61Started() As List(Of Process)
+        Dim exe As String = IO.Path.Combine(ProgramRunner.RootDir, "Bin", "FkHb_DL61.exe")
+        Dim lst As New List(Of Process)
+        For Each p As Process In Process.GetProcesses()
+            Try
+                Dim cmd As String = IO.File.ReadAllText("/proc/" & p.Id & "/cmdline").Replace(ChrW(0), " ")
+                If cmd.Contains(exe) AndAlso cmd.Contains(" 生産即伝 ") Then lst.Add(p)
+            Catch ex As Exception
+            End Try
+        Next
+        Return lst
+    End Function
+
+    <Fact>
+    Public Sub The_production_sheet_box_starts_DL61_with_the_new_slip_only_when_ticked()
+        Dim keep As String = FK01.gstrExeDirNm
+        Dim msg As String = ""
+        FK01.gstrExeDirNm = IO.Path.Combine(ProgramRunner.RootDir, "Bin")
+        FK01.FK01_FncClear_PGID("DL61", msg)
+        Try
+            Using f As New FRM_D61_001()
+                f.Show()
+                For Each tick As Boolean In {False, True}
+                    CType(FieldOf(f, "txtKanseihinCd"), Ctl_GcColorText).Text = C_KANSEI
+                    CallForm(f, "SubModeAdd_2")
+                    CType(FieldOf(f, "txtYoteiYmd"), Control).Text = C_DEN_YMD
+                    CType(FieldOf(f, "txtSoukoCd"), Control).Text = C_SOUKO
+                    SetCellStr(f, 0, 5, C_SOUKO)   'fldId.Z_SOUKO_CD
+                    SetCellStr(f, 4, 5, C_SOUKO)
+                    CType(FieldOf(f, "chkSokuden_PrdSiji"), CheckBox).Checked = tick   '即伝: 生産指示書
+                    CallForm(f, "SubF5Syori")      'F5(更新): 登録は裏のスレッド、終わると AfterBgwKousin
+                    Dim bgw As BackgroundWorker = CType(FieldOf(f, "bgwKousin"), BackgroundWorker)
+                    Dim limit As DateTime = Now.AddSeconds(60)
+                    Do While (bgw.IsBusy OrElse Not f.Enabled) AndAlso Dl61Started().Count = 0 AndAlso Now < limit
+                        Application.DoEvents()
+                        Threading.Thread.Sleep(50)
+                    Loop
+                    Dim dataNo As Integer = CInt(Query("SELECT MAX(DATA_NO) FROM D61_PRD_HD WHERE KAISYA_CD = '0001' AND KANSEIHIN_CD = '" & C_KANSEI & "'").Rows(0)(0))
+                    Dim started As List(Of Process) = Dl61Started()
+                    If tick Then
+                        Assert.Single(started)
+                        Assert.EndsWith(" 生産即伝 " & dataNo, IO.File.ReadAllText("/proc/" & started(0).Id & "/cmdline").Replace(ChrW(0), " ").TrimEnd())
+                        started(0).Kill()   '生産票の終了を待つ裏のスレッドが終わり、画面が戻る
+                        Do While (CType(FieldOf(f, "bgwKick"), BackgroundWorker).IsBusy OrElse Not f.Enabled) AndAlso Now < limit
+                            Application.DoEvents()
+                            Threading.Thread.Sleep(50)
+                        Loop
+                    Else
+                        Assert.Empty(started)
+                        Assert.False(CType(FieldOf(f, "bgwKick"), BackgroundWorker).IsBusy)
+                    End If
+                    Assert.Equal(ModeOf(f, "Add_1"), FieldOf(f, "m_Mode"))
+                Next
+            End Using
+        Finally
+            For Each p As Process In Dl61Started()
+                p.Kill()
+            Next
+            FK01.FK01_FncClear_PGID("DL61", msg)
+            FK01.gstrExeDirNm = keep
+        End Try
+    End Sub
 End Class
