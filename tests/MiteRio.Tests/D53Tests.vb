@@ -252,7 +252,7 @@ Public Class D53Tests
             FK01.gstrMyPgIniFullPath = keep(0) : FK01.gstrXlsDirNm = keep(1) : FK01.gstrMyTmpDirNm = keep(2)
         End Try
         '呼出元フォームなしでも処理中画面(検収報告書(正) 出力中)は閉じている
-        Assert.Empty(Application.OpenForms.OfType(Of FRM_COM09_001)())
+        Assert.Null(MDL_DL15_001.m_frmSyori)
         '印刷済みになり、既定のプリンタ(スタンドイン)に 1 件出る
         Dim ds As DataSet = Nothing
         FK01.gcnnMain.ExecuteAdapter("SELECT DENHA_FL FROM D53_KENSYU_HD WHERE KAISYA_CD = '0001' AND KENSYU_DATA_NO = " & hd.KENSYU_DATA_NO, ds, "")
