@@ -204,7 +204,9 @@ namespace AdvanceSoftware.VBReport
                     case BorderStyle.Thin: item.Style = ExcelBorderStyle.Thin; break;
                     case BorderStyle.Hair: item.Style = ExcelBorderStyle.Hair; break;
                     case BorderStyle.Thick: item.Style = ExcelBorderStyle.Thick; break;
-                    default: item.Style = ExcelBorderStyle.None; return;
+                    case BorderStyle.None: item.Style = ExcelBorderStyle.None; return;
+                    // Styles the code passes as plain numbers (CType(16777216, BorderStyle) ...) still draw a line.
+                    default: item.Style = ExcelBorderStyle.Thin; break;
                 }
                 Color? c = ToColor(color);
                 if (c.HasValue) item.Color.SetColor(c.Value);

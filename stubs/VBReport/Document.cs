@@ -186,6 +186,7 @@ namespace AdvanceSoftware.VBReport
             foreach (int[] at in cells)
             {
                 if (covered.Contains(Key(at[0], at[1]))) continue;
+                if (page.ColWidths[at[1] - 1] == 0 || page.RowHeights[at[0] - 1] == 0) continue; // hidden: not printed
                 ExcelRange cell = ws.Cells[at[0], at[1]];
                 ExcelStyle st = cell.Style;
                 var img = new CellImage { Row = at[0], Col = at[1] };
