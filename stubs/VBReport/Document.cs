@@ -89,6 +89,7 @@ namespace AdvanceSoftware.VBReport
             {
                 doc.PrinterSettings = settings;
                 doc.DocumentName = Name;
+                doc.DefaultPageSettings.Landscape = Pages.Count > 0 && Pages[0].Landscape;
                 List<PageSlice> slices = null;
                 int next = 0;
                 doc.PrintPage += (s, e) =>
