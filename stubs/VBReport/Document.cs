@@ -194,7 +194,8 @@ namespace AdvanceSoftware.VBReport
                 int[] span;
                 if (spans.TryGetValue(Key(at[0], at[1]), out span)) { img.RowSpan = span[0]; img.ColSpan = span[1]; }
                 object v = cell.Value;
-                try { img.Text = v == null ? "" : cell.Text; }
+                string nf = st.Numberformat.Format;   // EPPlus passes Excel's \\ (a literal \) to .NET as \, an escape of the next character; .NET reads \\ as Excel does
+                try { img.Text = v == null ? "" : nf.Contains("\\\\") && v is IFormattable && !(v is DateTime) ? ((IFormattable)v).ToString(nf, null) : cell.Text; }
                 catch (Exception) { img.Text = Convert.ToString(v); }
                 switch (st.HorizontalAlignment)
                 {

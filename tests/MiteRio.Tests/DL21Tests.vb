@@ -86,6 +86,21 @@ Public Class DL21Tests
         Assert.Equal(New Integer() {992101}, Listed())
     End Sub
 
+    <Fact>
+    Public Sub F10_prints_the_order_total_in_its_yen_and_dash_format()
+        FK01.gcnnMain.RunSql("UPDATE D22_HTU_BD SET INSU = 2, TANKA = 200, KIN = 8000 WHERE KAISYA_CD = '0001' AND HDATA_NO = 992102")
+        Using closer As Timer = ReportOutput.CloseMessageBoxes(), layout As New ProgramLayout("DL21", "注文書"), frm As New FRM_DL21_001
+            frm.chkPreview.Checked = False
+            frm.txtHtuNoFr.Text = "992102"
+            frm.txtHtuNoTo.Text = "992102"
+            Assert.Equal(New Integer() {992102}, Search(frm, frm.radTyohyo_Chu))
+            Dim jobs As Integer = ReportOutput.PrintJobCount()
+            frm.btnF10.PerformClick()
+            '税抜合計金額の書式 "\\#,##0-": 円記号、桁区切りの金額、終わりのダッシュ
+            Assert.Contains("\8,000-", ReportOutput.PrintedText(jobs))
+        End Using
+    End Sub
+
     Private Function DenhaFl(ByVal PI_HDataNo As Integer) As Integer
         Dim ds As DataSet = Nothing
         FK01.gcnnMain.ExecuteAdapter("SELECT DENHA_FL FROM D21_HTU_HD WHERE KAISYA_CD = '0001' AND HDATA_NO = " & PI_HDataNo, ds, "")

@@ -29,6 +29,22 @@ Public Module ReportOutput
         Return False
     End Function
 
+    ''' <summary>PI_Before 件より後に書き終わった印刷ジョブ(PostScript)の字を ghostscript の txtwrite で読む</summary>
+    Public Function PrintedText(ByVal PI_Before As Integer) As String
+        Dim limit As Date = Now.AddSeconds(20)
+        Do While Directory.GetFiles(PrintDir, "*.ps").Length <= PI_Before AndAlso Now < limit
+            Threading.Thread.Sleep(200)
+        Loop
+        Dim job As String = New DirectoryInfo(PrintDir).GetFiles("*.ps").OrderByDescending(Function(f) f.LastWriteTime).First().FullName
+        Dim psi As New ProcessStartInfo("gs", "-q -dNOPAUSE -dBATCH -sDEVICE=txtwrite -sOutputFile=- """ & job & """") With {
+            .UseShellExecute = False, .RedirectStandardOutput = True, .StandardOutputEncoding = Text.Encoding.UTF8}
+        Using gs As Process = Process.Start(psi)
+            Dim txt As String = gs.StandardOutput.ReadToEnd()
+            gs.WaitForExit()
+            Return txt
+        End Using
+    End Function
+
     ''' <summary>ブックの全シートの、値のあるセルの表示文字列</summary>
     Public Function CellTexts(ByVal PI_File As String) As List(Of String)
         Using pkg As New OfficeOpenXml.ExcelPackage(New FileInfo(PI_File))
