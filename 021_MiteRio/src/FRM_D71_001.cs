@@ -37,11 +37,11 @@ namespace MiteRio {
                     SpdComm.SetCellState_Editable(ref spdMain, PI_FirstRow + m_SpdInfo.Fld[CLS_D71_VAL.SEG_DENNO].Dan, m_SpdInfo.Fld[CLS_D71_VAL.SEG_DENNO].Retu, false);
                     SpdComm.SetCellState_Editable(ref spdMain, PI_FirstRow + m_SpdInfo.Fld[CLS_D71_VAL.SEG_DATANO].Dan, m_SpdInfo.Fld[CLS_D71_VAL.SEG_DATANO].Retu, false);
                     SpdComm.SetCellState_Editable(ref spdMain, PI_FirstRow + m_SpdInfo.Fld[CLS_D71_VAL.SEG_NYUKNKBN].Dan, m_SpdInfo.Fld[CLS_D71_VAL.SEG_NYUKNKBN].Retu, false);
-                    SpdComm.SetCellState_Editable(ref spdMain, PI_FirstRow + m_SpdInfo.Fld[CLS_D71_VAL.SEG_NYUKNKBNMEI].Dan, m_SpdInfo.Fld[CLS_D71_VAL.SEG_NYUKNKBN].Retu, false);
+                    SpdComm.SetCellState_Editable(ref spdMain, PI_FirstRow + m_SpdInfo.Fld[CLS_D71_VAL.SEG_NYUKNKBNMEI].Dan, m_SpdInfo.Fld[CLS_D71_VAL.SEG_NYUKNKBNMEI].Retu, false);
                     SpdComm.SetCellState_Editable(ref spdMain, PI_FirstRow + m_SpdInfo.Fld[CLS_D71_VAL.SEG_NYUKNSBT].Dan, m_SpdInfo.Fld[CLS_D71_VAL.SEG_NYUKNSBT].Retu, false);
-                    SpdComm.SetCellState_Editable(ref spdMain, PI_FirstRow + m_SpdInfo.Fld[CLS_D71_VAL.SEG_NYUKNSBTMEI].Dan, m_SpdInfo.Fld[CLS_D71_VAL.SEG_NYUKNSBT].Retu, false);
+                    SpdComm.SetCellState_Editable(ref spdMain, PI_FirstRow + m_SpdInfo.Fld[CLS_D71_VAL.SEG_NYUKNSBTMEI].Dan, m_SpdInfo.Fld[CLS_D71_VAL.SEG_NYUKNSBTMEI].Retu, false);
                     SpdComm.SetCellState_Editable(ref spdMain, PI_FirstRow + m_SpdInfo.Fld[CLS_D71_VAL.SEG_FURIKBN].Dan, m_SpdInfo.Fld[CLS_D71_VAL.SEG_FURIKBN].Retu, false);
-                    SpdComm.SetCellState_Editable(ref spdMain, PI_FirstRow + m_SpdInfo.Fld[CLS_D71_VAL.SEG_FURIKBNMEI].Dan, m_SpdInfo.Fld[CLS_D71_VAL.SEG_FURIKBN].Retu, false);
+                    SpdComm.SetCellState_Editable(ref spdMain, PI_FirstRow + m_SpdInfo.Fld[CLS_D71_VAL.SEG_FURIKBNMEI].Dan, m_SpdInfo.Fld[CLS_D71_VAL.SEG_FURIKBNMEI].Retu, false);
                     SpdComm.SetCellState_Editable(ref spdMain, PI_FirstRow + m_SpdInfo.Fld[CLS_D71_VAL.SEG_NYUKNBI].Dan, m_SpdInfo.Fld[CLS_D71_VAL.SEG_NYUKNBI].Retu, false);
 
                     // 親伝票の場合は変更を許可しない
