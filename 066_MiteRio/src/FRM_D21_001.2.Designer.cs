@@ -435,9 +435,9 @@ namespace MiteRio
 						udt_HtuBd.HIN_NM1 = PI_PrdData.Bd[ix].HIN_NM1;
 						udt_HtuBd.KIKAKU = PI_PrdData.Bd[ix].KIKAKU;
 						udt_HtuBd.SUNPOU_1 = PI_PrdData.Bd[ix].Z_SUNPOU_1;
-						udt_HtuBd.SUNPOU_2 = PI_PrdData.Bd[ix].Z_SUNPOU_1;
-						udt_HtuBd.SUNPOU_3 = PI_PrdData.Bd[ix].Z_SUNPOU_1;
-						udt_HtuBd.SUNPOU_4 = PI_PrdData.Bd[ix].Z_SUNPOU_1;
+						udt_HtuBd.SUNPOU_2 = PI_PrdData.Bd[ix].Z_SUNPOU_2;
+						udt_HtuBd.SUNPOU_3 = PI_PrdData.Bd[ix].Z_SUNPOU_3;
+						udt_HtuBd.SUNPOU_4 = PI_PrdData.Bd[ix].Z_SUNPOU_4;
 						udt_HtuBd.Kou_HIJYU = PI_PrdData.Bd[ix].Kou_HIJYU;
 						udt_HtuBd.Hyo_METUKE = PI_PrdData.Bd[ix].Hyo_METUKE;
 						udt_HtuBd.Hin_JUR_HSU_FL = PI_PrdData.Bd[ix].Hin_JUR_HSU_FL;
