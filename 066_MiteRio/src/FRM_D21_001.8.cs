@@ -17,7 +17,7 @@ namespace MiteRio
         private int ShowZaikoItiran(int PI_FirstRow, bool PI_CanSelect)
         {
             // Declared outside the row loop and set only when a matching HMEI_SEQ is found in
-            // m_HtuOld. A row with no match keeps the value from an earlier row.
+            // m_HtuOld. It is reset for each row, so a row with no match gets the default value.
             FKDef.genmNyuukaFl typNyuukaFlOld = default;
             FKDef.genmNyuukaFl typNyuukaFl;
             // Stays -255 when an exception is raised; it is set to 0 only after the whole flow
@@ -134,6 +134,7 @@ namespace MiteRio
                     typZaikoWrk.SUNPOU_3 = SpdComm.GetCellValue_Decimal(ref spdMain, lngDan + withBlock.Fld[12].Dan, withBlock.Fld[12].Retu);
                     typZaikoWrk.SUNPOU_4 = SpdComm.GetCellValue_Decimal(ref spdMain, lngDan + withBlock.Fld[15].Dan, withBlock.Fld[15].Retu);
                     typNyuukaFl = (FKDef.genmNyuukaFl)SpdComm.GetCellValue_Integer(ref spdMain, lngDan + withBlock.Fld[45].Dan, withBlock.Fld[45].Retu);
+                    typNyuukaFlOld = default;
                     for (int i = 0; i <= m_HtuOld.Bd.Count - 1; i++)
                     {
                         if (lngHMEI_SEQ_Wrk == m_HtuOld.Bd[i].HMEI_SEQ)
