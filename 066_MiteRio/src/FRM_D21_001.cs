@@ -51,9 +51,13 @@ public partial class FRM_D21_001 : FRM_COM01_001
                         // The stock list opens only when field 38 holds "010" or "020". For any
                         // other value F1 is left to FncItiranKeyDown. The error message is shown
                         // only when the list is opened and returns nonzero.
-                        if ((denku == "010" || denku == "020") && ShowZaikoItiran(baseRow, editable) != 0)
+                        if (denku == "010" || denku == "020")
                         {
-                            errMsg = "在庫一覧画面の表示に失敗しました";
+                            e.Handled = true;
+                            if (ShowZaikoItiran(baseRow, editable) != 0)
+                            {
+                                errMsg = "在庫一覧画面の表示に失敗しました";
+                            }
                         }
                     }
                     break;
@@ -81,10 +85,9 @@ public partial class FRM_D21_001 : FRM_COM01_001
                                         {
                                             ChangeKosinBtnStateToCanUse();
                                         }
-                                        // The editor is refreshed from the cell before the remark
-                                        // name is written, so the name written next is not
+                                        // The editor is refreshed from the cell after the remark
+                                        // name is written, so the name written is not
                                         // overwritten by stale editor text.
-                                        EditorUpdateFromCell();
                                         SpdComm2.gtypSpdFldInfo tekiFld = m_SpdInfo.Fld[4];
                                         bool setFlg = true;
                                         sheet = spd1_Main;
@@ -92,6 +95,7 @@ public partial class FRM_D21_001 : FRM_COM01_001
                                         // between them.
                                         SpdComm.SetCellValue_String(ref sheet, baseRow + tekiFld.Dan, tekiFld.Retu, FK02.gusrFK02_Tekiyou.TEKI_NM1 + FK02.gusrFK02_Tekiyou.TEKI_NM2, ref setFlg);
                                         spd1_Main = sheet;
+                                        EditorUpdateFromCell();
                                     }
                                     // A plain F4 with no modifiers also commits the cell and moves
                                     // to the next editable cell. With any modifier held, focus
