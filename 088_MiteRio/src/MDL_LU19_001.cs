@@ -600,7 +600,7 @@ namespace MiteRio
 
 				// One report row per payment record. TOTALKIN is looked up from the per-customer
 				// amounts by scanning backwards, so the last row for a code wins; with a single
-				// row that value is used without checking the code.
+				// row that value is used only when the code matches.
 				for (CNT17 = 0; CNT17 <= DS_NYUKIN.Tables[0].Rows.Count - 1; CNT17++)
 				{
 					var DR_JISSEKITbl = DT_JISSEKITbl.NewRow();
@@ -629,7 +629,7 @@ namespace MiteRio
 					}
 					else if (DT_KAISYUTbl.Rows.Count == 1)
 					{
-						DR_JISSEKITbl["TOTALKIN"] = RuntimeHelpers.GetObjectValue(DT_KAISYUTbl.Rows[0]["TOTALKIN"]);
+						DR_JISSEKITbl["TOTALKIN"] = string.Equals(Conversions.ToString(DS_NYUKIN.Tables[0].Rows[CNT17]["SEQSK_CD"]), Conversions.ToString(DT_KAISYUTbl.Rows[0]["SEQSK_CD"])) ? RuntimeHelpers.GetObjectValue(DT_KAISYUTbl.Rows[0]["TOTALKIN"]) : (object)0;
 					}
 					else if (DT_KAISYUTbl.Rows.Count == 0)
 					{
@@ -665,7 +665,7 @@ namespace MiteRio
 					}
 					else if (DT_KAISYUTbl.Rows.Count == 1)
 					{
-						DR_JISSEKITbl["TOTALKIN"] = RuntimeHelpers.GetObjectValue(DT_KAISYUTbl.Rows[0]["TOTALKIN"]);
+						DR_JISSEKITbl["TOTALKINKEI"] = RuntimeHelpers.GetObjectValue(DT_KAISYUTbl.Rows[0]["TOTALKIN"]);
 					}
 					else if (DT_KAISYUTbl.Rows.Count == 0)
 					{
@@ -704,7 +704,7 @@ namespace MiteRio
 					}
 					else if (DT_KAISYUTbl.Rows.Count == 1)
 					{
-						DR_JISSEKITbl["TOTALKIN"] = RuntimeHelpers.GetObjectValue(DT_KAISYUTbl.Rows[0]["TOTALKIN"]);
+						DR_JISSEKITbl["TOTALKIN"] = string.Equals(Conversions.ToString(DS_NYUNASHI.Tables[0].Rows[CNT20]["TOKSK_CD"]), Conversions.ToString(DT_KAISYUTbl.Rows[0]["SEQSK_CD"])) ? RuntimeHelpers.GetObjectValue(DT_KAISYUTbl.Rows[0]["TOTALKIN"]) : (object)0;
 					}
 					else if (DT_KAISYUTbl.Rows.Count == 0)
 					{
@@ -738,7 +738,7 @@ namespace MiteRio
 					}
 					else if (DT_KAISYUTbl.Rows.Count == 1)
 					{
-						DR_JISSEKITbl["TOTALKIN"] = RuntimeHelpers.GetObjectValue(DT_KAISYUTbl.Rows[0]["TOTALKIN"]);
+						DR_JISSEKITbl["TOTALKINKEI"] = RuntimeHelpers.GetObjectValue(DT_KAISYUTbl.Rows[0]["TOTALKIN"]);
 					}
 					else if (DT_KAISYUTbl.Rows.Count == 0)
 					{

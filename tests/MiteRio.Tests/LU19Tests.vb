@@ -28,8 +28,8 @@ Public Class LU19Tests
         FK01.gcnnMain.RunSql("DELETE FROM M29_TANTO WHERE KAISYA_CD = '0001' AND TAN_CD = 'L19X'")
         FK01.gcnnMain.RunSql("DELETE FROM M32_TOKSK WHERE KAISYA_CD = '0001' AND TOKSK_CD IN ('TLU19A', 'TLU19B')")
         FK01.gcnnMain.RunSql("DELETE FROM R13_KAISYU_YOTEI WHERE KAISYA_CD = '0001' AND SEQSK_CD IN ('TLU19A', 'TLU19B')")
-        FK01.gcnnMain.RunSql("DELETE FROM D71_NYUKN_HD WHERE KAISYA_CD = '0001' AND DATA_NO = 99191")
-        FK01.gcnnMain.RunSql("DELETE FROM D72_NYUKN_BD WHERE KAISYA_CD = '0001' AND DATA_NO = 99191")
+        FK01.gcnnMain.RunSql("DELETE FROM D71_NYUKN_HD WHERE KAISYA_CD = '0001' AND DATA_NO IN (99191, 99193, 99194)")
+        FK01.gcnnMain.RunSql("DELETE FROM D72_NYUKN_BD WHERE KAISYA_CD = '0001' AND DATA_NO IN (99191, 99193, 99194)")
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -70,6 +70,29 @@ Public Class LU19Tests
             Assert.Equal("＊LU19担当計＊", dt.Rows(2)("SEQSK_RM").ToString())
             Assert.Equal(150000, CInt(dt.Rows(2)("TOTALKIN")))
             Assert.Equal(110000, CInt(dt.Rows(2)("ZAN")))
+        End Using
+    End Sub
+
+    ''' <summary>回収予定のある請求先が１つ：その請求先の２回の入金は残を繰り越し、予定のない請求先の入金は載らない</summary>
+    <Fact>
+    Public Sub GetDataJI_with_one_scheduled_customer_carries_its_balance_and_leaves_out_the_others()
+        FK01.gcnnMain.RunSql("DELETE FROM R13_KAISYU_YOTEI WHERE KAISYA_CD = '0001' AND SEQSK_CD = 'TLU19B'")
+        FK01.gcnnMain.RunSql("INSERT INTO D71_NYUKN_HD (KAISYA_CD, DATA_NO, DEN_YMD, SIME_YMD, SEQSK_CD, TOKSK_CD) VALUES " &
+                             "('0001', 99193, '20240615', '20240620', 'TLU19A', 'TLU19A'), ('0001', 99194, '20240612', '20240620', 'TLU19B', 'TLU19B')")
+        FK01.gcnnMain.RunSql("INSERT INTO D72_NYUKN_BD (KAISYA_CD, DATA_NO, LINE_NO, DENKU_CD, KIN) VALUES " &
+                             "('0001', 99193, 1, '612', 20000), ('0001', 99194, 1, '612', 5000)")
+        Using f As New FRM_LU19_001
+            SetJoken(f, MDL_LU19_001.TyohyoSyu.Jisseki)
+            Dim ds As New DataSet, msg As String = ""
+            Assert.True(MDL_LU19_001.GetDataJI(ds, msg) = 0, msg)
+            Dim dt As DataTable = ds.Tables(0)
+            ' 明細2行(TLU19A の入金2回) + 担当者計 + 事業所計 + 会社計
+            Assert.Equal(5, dt.Rows.Count)
+            Assert.Equal("TLU19A", dt.Rows(1)("SEQSK_CD").ToString())
+            Assert.Equal(60000, CInt(dt.Rows(1)("KINKEI")))
+            Assert.Equal(40000, CInt(dt.Rows(1)("ZAN")))
+            Assert.Equal(100000, CInt(dt.Rows(2)("TOTALKIN")))
+            Assert.Equal(40000, CInt(dt.Rows(2)("ZAN")))
         End Using
     End Sub
 
