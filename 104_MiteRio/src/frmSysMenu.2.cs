@@ -77,7 +77,7 @@ namespace MiteRio
 			// Read the designer widths here, before Load collapses both panels to zero; the
 			// toggles later restore these stored widths.
 			this.C_npnlDocWidth = this.pnlDoc.Width;
-			this.C_npnlInfoWidth = this.pnlInfoMain.Width;
+			this.C_npnlInfoWidth = this.pnlInfo.Width;
 		}
 
 		private void frmSysMenu_Load(object sender, EventArgs e)
