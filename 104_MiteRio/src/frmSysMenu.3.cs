@@ -113,7 +113,7 @@ namespace MiteRio
 
 				for (int i = 0, loopTo1 = TabTyouhyou.TabCount - 1; i <= loopTo1; i++)
 				{
-					if (Operators.CompareString(Conversions.ToString(btn.Tag), Conversions.ToString(TabMenu.TabPages[i].Tag), false) == 0)
+					if (Operators.CompareString(Conversions.ToString(btn.Tag), Conversions.ToString(TabTyouhyou.TabPages[i].Tag), false) == 0)
 					{
 						infoIndex = i;
 						break;
@@ -894,6 +894,10 @@ namespace MiteRio
 				// returns after an error message was set.
 				Enabled = true;
 				this.Cursor = Cursors.Default;
+				if (!bgWorker.IsBusy)
+				{
+					Ani_ProgressRev1.EndDsp();
+				}
 
 				if (Operators.CompareString(strMsg, "", false) != 0)
 				{
