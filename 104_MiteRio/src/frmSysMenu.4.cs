@@ -300,8 +300,8 @@ namespace MiteRio
         public System.Windows.Forms.TabPage TabPageKaikei;
         /// <summary>
         /// The two accounting buttons take their Tag from constants rather than literals. Button24
-        /// is captioned as journal account settings but gets C_PGID_YAYOI_SAKUSEI, and Button27
-        /// gets C_PGID_YAYOI_SETTEI.
+        /// is captioned as journal account settings and gets C_PGID_YAYOI_SETTEI, and Button27
+        /// gets C_PGID_YAYOI_SAKUSEI.
         /// </summary>
         public System.Windows.Forms.Button Button24;
         public System.Windows.Forms.Button Button27;
@@ -2300,7 +2300,7 @@ namespace MiteRio
             this.Button24.Name = "Button24";
             this.Button24.Size = new System.Drawing.Size(206, 83);
             this.Button24.TabIndex = 0;
-            this.Button24.Tag = C_PGID_YAYOI_SAKUSEI;
+            this.Button24.Tag = C_PGID_YAYOI_SETTEI;
             this.Button24.Text = "仕訳科目\r\n設定";
             this.Button24.TextAlign = System.Drawing.ContentAlignment.TopLeft;
             this.Button24.UseVisualStyleBackColor = false;
@@ -2313,7 +2313,7 @@ namespace MiteRio
             this.Button27.Name = "Button27";
             this.Button27.Size = new System.Drawing.Size(206, 84);
             this.Button27.TabIndex = 1;
-            this.Button27.Tag = C_PGID_YAYOI_SETTEI;
+            this.Button27.Tag = C_PGID_YAYOI_SAKUSEI;
             this.Button27.Text = "仕訳\r\n作成";
             this.Button27.TextAlign = System.Drawing.ContentAlignment.TopLeft;
             this.Button27.UseVisualStyleBackColor = false;

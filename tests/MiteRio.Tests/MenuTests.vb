@@ -107,4 +107,21 @@ Public Class MenuTests
             End Try
         End Using
     End Sub
+
+    ''' <summary>会計ソフト＝大臣：仕訳科目設定ボタンは大臣仕訳設定(F24)を、仕訳作成ボタンは大臣の仕訳作成(C84)を起動する</summary>
+    <Fact>
+    Public Sub Journal_buttons_start_the_accounting_programs_they_are_captioned_for()
+        FK01.gcnnMain.RunSql("UPDATE C15_UNYO SET UNYO_VAL = '4' WHERE KAISYA_CD = '0001' AND UNYO_KEY = 'KAIKEI_SOFT'")
+        Try
+            Using f As New frmSysMenu()
+                f.Show()
+                Settle()
+                Assert.Equal("仕訳科目" & vbCrLf & "設定", f.Button24.Text)
+                Assert.Equal("F24", CStr(f.Button24.Tag))
+                Assert.Equal("C84", CStr(f.Button27.Tag))
+            End Using
+        Finally
+            FK01.gcnnMain.RunSql("UPDATE C15_UNYO SET UNYO_VAL = '0' WHERE KAISYA_CD = '0001' AND UNYO_KEY = 'KAIKEI_SOFT'")
+        End Try
+    End Sub
 End Class
