@@ -28,10 +28,10 @@ namespace MiteRio
 
             // SetEditor / EditorUpdateFromCell (formerly SpdFldIdx)
             DENKU_NA = Bi, NYUSYO_KB_NA = Bi_Mino, SYOHIN_NA = SejyutuCd, KIKAKU_CD = SejyutuCd2, TOKUI_NA = KikakuKata,
-            GENTAN_CHU_SU = TateSunpou, GENPIN_CHU_SU = TateSunpou_Kousa, GENPIN_CHU_SU_V1 = TateSunpou_Kousa2,
-            TANHIN_SU = YokoSunpou, TANBOU_SU = YokoSunpou_Kousa, KAMIMI_W = YokoSunpou_Kousa2,
-            KAMIMI_SU = KousaSunpou, KATAM_CHU_SU = KousaSunpou_Kousa, KATAM_JU = KousaSunpou_Kousa2,
-            GENPIN_CHU_SU_V2 = Tani, RYOSMI_W = FreeSunpou_Kousa, RYOSMI_SU = FreeSunpou_Kousa2,
+            GENTAN_CHU_SU = TateSunpou, TANHIN_SU = TateSunpou_Kousa, TANBOU_SU = TateSunpou_Kousa2,
+            GENPIN_CHU_SU = YokoSunpou, KAMIMI_W = YokoSunpou_Kousa, KAMIMI_SU = YokoSunpou_Kousa2,
+            GENPIN_CHU_SU_V1 = KousaSunpou, KATAM_CHU_SU = KousaSunpou_Kousa, KATAM_JU = KousaSunpou_Kousa2,
+            GENPIN_CHU_SU_V2 = FreeSunpou, RYOSMI_W = FreeSunpou_Kousa, RYOSMI_SU = FreeSunpou_Kousa2,
             NYUSU_KETA_V1 = SuuRyou, JYURYO = JuuRyou, NYUSYO_CD = Nouki, URI_KETA = JikaiNouki, SMO_NOU_DT = NoukiYmd,
             YOBI_NA_V1 = SiyouJyouken, JUPPI_XPITCH_KETA = BikouKataban, SUR_KETA = KS_Kataban_Flg,
             TANKA = Tanka, KINGAKU = Kin, NURI_CD = Tekiyou, DENPYO_CD = Tekiyou2, HINSYU_NA = Loss_Hinmei, KAZEI_NA = Loss_Tyuusi,

@@ -284,4 +284,32 @@ Public Class D21Tests
             Assert.Equal("TD21", CStr(CallForm(f, "GetStr", 0, Fld(f, "SOUKO_CD"))).Trim())
         End Using
     End Sub
+
+    ''' <summary>明細の寸法２と長さ：セルに打った値（10 以上）が発注明細に保存される</summary>
+    <Fact>
+    Public Sub Dimensions_typed_into_a_line_are_stored()
+        Using f As New FRM_D21_001()
+            f.Show()
+            Application.DoEvents()
+            f.txtSirskCd.Focus()
+            TypeAndPress(f, C_SIRSK, Keys.Enter)
+            TypeAndPress(f, Nothing, Keys.Enter)
+            TypeAndPress(f, f.txtDenYmd.Text, Keys.Enter)
+            f.txtTanCd.Focus()
+            TypeAndPress(f, ProgramRunner.C_TAN_CD, Keys.Enter)
+            TypeLine(f, 0, "TD21HINA", "2", "100")
+            ClickCell(f, 0, "SUNPO_D2")
+            TypeAndPress(f, "25.5", Keys.Enter)
+            ClickCell(f, 0, "SUNPO_L")
+            TypeAndPress(f, "3000", Keys.Enter)
+            PressF5(f)
+            Assert.StartsWith("Ok", BgResult(f))
+            Dim ds As New DataSet
+            Dim sql As String = "SELECT B.SUNPOU_2, B.SUNPOU_4 FROM D22_HTU_BD AS B JOIN D21_HTU_HD AS H ON H.KAISYA_CD = B.KAISYA_CD AND H.HDATA_NO = B.HDATA_NO" &
+                " WHERE H.KAISYA_CD = '0001' AND H.SIRSK_CD = '" & C_SIRSK & "'"
+            Assert.True(FK01.gcnnMain.ExecuteAdapter(sql, ds, "") = Com01Def.Com01Err.Ok, sql)
+            Assert.Equal(25.5D, CDec(ds.Tables(0).Rows(0)("SUNPOU_2")))
+            Assert.Equal(3000D, CDec(ds.Tables(0).Rows(0)("SUNPOU_4")))
+        End Using
+    End Sub
 End Class
