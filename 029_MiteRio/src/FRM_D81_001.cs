@@ -1,4 +1,4 @@
-// Part 029 (D81 支払入力): the rest of FRM_D81_001 that the first commit's FRM_D81_001_03______.cs
+// Part 029 (D81 支払入力): the rest of FRM_D81_001 that the first commit's FRM_D81_001.EditModes.cs
 // (SubModeEdit_2 / SubModeCopyAdd_2 / SubModeQuickEdit_2 / SubModeDoujiSousai) calls and does not
 // hold: the form's fields, modes and the helpers those methods call, written from their calls, plus
 // the function keys that start them: F5 登録 (start entry / register / delete), F6 修正 (call a slip
@@ -354,7 +354,7 @@ namespace MiteRio
             return decimal.TryParse(Conversions.ToString(v ?? "").Replace(",", ""), out d) ? d : 0m;
         }
 
-        // ■■ 4つの画面切替（FRM_D81_001_03）が呼ぶもの ■■
+        // ■■ 4つの画面切替（FRM_D81_001.EditModes.cs）が呼ぶもの ■■
 
         /// <summary>入力キャッシュ（集計・明細表示）をクリア。伝票データ m_ShaNew はここでは消さない</summary>
         private void HensuuClear_On_DataInput()
