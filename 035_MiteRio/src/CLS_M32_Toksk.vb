@@ -306,7 +306,7 @@ Partial Public Class CLS_M32_Toksk
     End Function
 #End Region
 
-    ' Merged from 072_MiteRio/src/CLS_M32_Toksk.4.vb: members that callers use and this copy lacks.
+    ' Merged from 072_MiteRio/src/CLS_M32_Toksk.UpdateDelete.vb: members that callers use and this copy lacks.
     ' FncLockMyRec's "no counter check" value; 072's copy writes it as the default -1.
     Private Const defLockCntrNew As Integer = -1
     Public Function Update_M32_TOKSK_SimeKeizokuFl(ByVal PI_KaisyaCd As String, ByVal PI_SeqskCd As String,
