@@ -1,6 +1,6 @@
 // Part 063 (D01 見積入力): the grid field numbers of FRM_D01_001 (m_SpdInfo.Fld index), which no file of the
 // first commit declares. The members follow the order in which SetSpdInfo lays the fields out (0..38 shown,
-// 39..65 hidden). The calculation code (FRM_D01_001.5.designer.cs, .6.cs) names the same fields by the item
+// 39..65 hidden). The calculation code (FRM_D01_001.QuantityInput.cs, FRM_D01_001.PriceInput.cs) names the same fields by the item
 // names it reads; those names stand here as further members with the number of the field that holds that item
 // (the item names of SkipSetting_By_C11_KOUMOKU, the numbers ErrCheck_2 / SetEditor / ShowSetumei use, and the
 // arguments the calculation code hands to AutoCalc_Jur / AutoCalc_Kin / AutoCalc_JyuNagasa, as the order entry names them).
