@@ -401,7 +401,7 @@ Partial Public Class CLS_D11_Uri
 
 #End Region
 
-    ' Merged from 065_MiteRio/src/CLS_D11_Uri.5.vb, 065_MiteRio/src/CLS_D11_Uri.vb, 065_MiteRio/src/CLS_D11_Uri.10.vb, 065_MiteRio/src/CLS_D11_Uri.11.vb, 065_MiteRio/src/CLS_D11_Uri.12.vb, 065_MiteRio/src/CLS_D11_Uri.13.vb, 065_MiteRio/src/CLS_D11_Uri.14.vb, 065_MiteRio/src/CLS_D11_Uri.3.vb, 065_MiteRio/src/CLS_D11_Uri.6.vb, 065_MiteRio/src/CLS_D11_Uri.7.vb, 065_MiteRio/src/CLS_D11_Uri.8.vb: members that callers use and this copy lacks.
+    ' Merged from 065_MiteRio/src/CLS_D11_Uri.UpdateSlip.vb, 065_MiteRio/src/CLS_D11_Uri.vb, 065_MiteRio/src/CLS_D11_Uri.DetailTable.vb, 065_MiteRio/src/CLS_D11_Uri.LogsAndMasters.vb, 065_MiteRio/src/CLS_D11_Uri.Ledgers.vb, 065_MiteRio/src/CLS_D11_Uri.SlipTypes.vb, 065_MiteRio/src/CLS_D11_Uri.HelperTypes.vb, 065_MiteRio/src/CLS_D11_Uri.RowToStruct.vb, 065_MiteRio/src/CLS_D11_Uri.DeleteSlip.vb, 065_MiteRio/src/CLS_D11_Uri.CollectionAndLocks.vb, 065_MiteRio/src/CLS_D11_Uri.OrderShipment.vb: members that callers use and this copy lacks.
     Public Function UpdateOneDenpyo(ByRef PI_HdStruct As gtypUriHd, _
                                     ByVal PI_MntYmd As String, _
                                     ByVal PI_CanCommit As Boolean, _
