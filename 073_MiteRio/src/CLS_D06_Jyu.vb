@@ -329,7 +329,7 @@ Partial Public Class CLS_D06_Jyu
 
     End Function
 
-    ' Merged from 072_MiteRio/src/CLS_D06_Jyu.5.vb, 072_MiteRio/src/CLS_D06_Jyu.6.vb, 072_MiteRio/src/CLS_D06_Jyu.7.vb, 072_MiteRio/src/CLS_D06_Jyu.8.vb: members that callers use and this copy lacks.
+    ' Merged from 072_MiteRio/src/CLS_D06_Jyu.HeaderRows.vb, 072_MiteRio/src/CLS_D06_Jyu.InsertLines.vb, 072_MiteRio/src/CLS_D06_Jyu.UpdateLines.vb, 072_MiteRio/src/CLS_D06_Jyu.HistoryLog.vb: members that callers use and this copy lacks.
     Public Function Update_D06_JYU_HD_Cnter(PI_KaisyaCd As String, PI_JDataNo As Integer _
                                         , ByRef PO_ErrMsg As String) As Integer
 
