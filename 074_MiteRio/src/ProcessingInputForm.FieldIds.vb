@@ -1,7 +1,7 @@
-' ProcessingInputForm.40.vb: the form's own pieces that the other partial files use and no file holds
+' ProcessingInputForm.FieldIds.vb: the form's own pieces that the other partial files use and no file holds
 ' (written from the callers): the sign enum genmFugouMode of the slip-kind master (SUR_FUGO /
 ' TANKA_FUGO / KNG_FUGO: 1 = plus, -1 = minus, 0 = none), the grid field names e_SpdFldNo that
-' ProcessingInputForm.8.vb uses (each points at the FieldId column it stands for), and
+' ProcessingInputForm.SpreadEvents.vb uses (each points at the FieldId column it stands for), and
 ' SetZaiField_to_ZaiInfoList, which shows the material lines of m_ZaiInfoLst in the five
 ' txtZai_* rows with the material totals, and the handler of the grid menu item mnuZaiko (倉庫別在庫一覧).
 Imports GrapeCity.Win.Editors
@@ -16,7 +16,7 @@ Partial Public Class ProcessingInputForm
         Plus = 1
     End Enum
 
-    ''' <summary>ProcessingInputForm.8.vb の明細項目名 → 同じ列の FieldId</summary>
+    ''' <summary>ProcessingInputForm.SpreadEvents.vb の明細項目名 → 同じ列の FieldId</summary>
     Private Enum e_SpdFldNo
         '数値エディタで何もしない項目
         TeikeiSuu = FieldId.SUNPOU_1
