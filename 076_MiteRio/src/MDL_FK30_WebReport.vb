@@ -4,7 +4,7 @@ Option Explicit On
 Imports System.Data.SqlClient
 
 ' MDL_FK30_WebReport: the WebReport (電子帳簿) link module that DL11, DL18, DL01, D06, D21, D31 and D81 call and
-' that no part holds. Written here from DL11's calls (DeliveryDocumentForm.2/.3/.7): the program table row
+' that no part holds. Written here from DL11's calls (DeliveryDocumentForm.FormLoad/.SearchList/.WebUpload): the program table row
 ' (GetC12Program, m_PgTableInfo) and the customer's WebReport user name (GetWRNmFromFKToksk) come from the main DB;
 ' the rest needs the external WebReport DB and storage, whose connection settings this installation does not hold,
 ' so ConnectToWebReportDB refuses and the upload stops with the callers' own message.
