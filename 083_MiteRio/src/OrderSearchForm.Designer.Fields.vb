@@ -1,5 +1,5 @@
 ' OrderSearchForm の部品宣言（売上明細表 詳細設定）。デザイナー部品 (OrderSearchForm.Designer.vb = InitializeComponent,
-' OrderSearchForm.2～4.Designer.vb = Part2..4) が生成・設定するコントロールの宣言と Dispose。
+' OrderSearchForm.BasicTab/.DetailTab/.OtherTabs.Designer.vb = Part2..4) が生成・設定するコントロールの宣言と Dispose。
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Public Class OrderSearchForm
     Inherits System.Windows.Forms.Form
