@@ -1,4 +1,0 @@
-Partial Class FRM_LU42_002
-    Inherits System.Windows.Forms.Form
-
-End Class
