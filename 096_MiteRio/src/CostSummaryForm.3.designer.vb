@@ -1,4 +1,0 @@
-Partial Class CostSummaryForm
-    Inherits System.Windows.Forms.Form
-
-End Class
