@@ -3,7 +3,7 @@ Option Explicit On
 
 ' 売上 (CLS_D11_Uri) の、売上入力 (D11, 065) が読む形の読込 SQL とヘッダー転記。
 ' 共有クラス (072 の CLS_D11_Uri) には同名の MakeSqlRead / SetToStructHd があるが列の組が違うため、
-' 065 の CLS_D11_Uri.2.vb / .3.vb の MakeSqlRead・SqlText・SetToStructHd を名前を変えてここに持ち込み、
+' 065 の CLS_D11_Uri.ReadSql.vb / CLS_D11_Uri.RowToStruct.vb の MakeSqlRead・SqlText・SetToStructHd を名前を変えてここに持ち込み、
 ' 5 引数の GetOneDenpyo (明細の転記 SetToStructBd は 065 の形) がこれを使う。
 ' 共有の InsertOneDenpyo は整備売上 (D57, 072) の形で、明細を Insert_D12_URI_BD_NrmLine で書くため
 ' 売上入力の明細項目 (員数・重量・寸法・公差・ロット・延べ長さ ...) が落ちる。売上入力の登録は
