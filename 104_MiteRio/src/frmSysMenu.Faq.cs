@@ -1,5 +1,5 @@
 // Part 104 (main menu): the handler of the menu item マニュアル > FAQ検索 (ToolStripMenuItem_FAQ, joined in
-// frmSysMenu.6.cs). It opens the FAQ page of the Manual folder, as the two manual items beside it open
+// frmSysMenu.ControlProperties.cs). It opens the FAQ page of the Manual folder, as the two manual items beside it open
 // theirs.
 using System;
 using System.Diagnostics;

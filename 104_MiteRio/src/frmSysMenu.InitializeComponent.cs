@@ -58,13 +58,13 @@ namespace MiteRio
         public System.Windows.Forms.ToolStripMenuItem menuItemKaisya;
         public System.Windows.Forms.ToolStripMenuItem menuItemInsKaisya;
         public System.Windows.Forms.ToolStripMenuItem menuItemDelKaisya;
-#if false // repeat: the property in frmSysMenu.5.cs/.6.cs stands (it joins the handlers)
+#if false // repeat: the property in frmSysMenu.DocLinkProperties.cs/frmSysMenu.ControlProperties.cs stands (it joins the handlers)
         public System.Windows.Forms.ToolStripMenuItem menuItemDelDenData;
 #endif
         public System.Windows.Forms.ToolStripMenuItem その他SToolStripMenuItem;
         public System.Windows.Forms.ToolStripMenuItem menuItemAutoUpdate;
         public System.Windows.Forms.ToolStripMenuItem menuItemTanmatu;
-#if false // repeat: the property in frmSysMenu.5.cs/.6.cs stands (it joins the handlers)
+#if false // repeat: the property in frmSysMenu.DocLinkProperties.cs/frmSysMenu.ControlProperties.cs stands (it joins the handlers)
         public System.Windows.Forms.ToolStripMenuItem menuItemOpelog;
         public System.Windows.Forms.ToolStripMenuItem menuItemLicense;
 #endif
@@ -92,7 +92,7 @@ namespace MiteRio
         public System.Windows.Forms.ToolStripMenuItem ToolStrip_LU20;
         public System.Windows.Forms.ToolStripMenuItem ToolStrip_LU21;
         public System.Windows.Forms.ToolStripMenuItem ToolStrip_LU19;
-#if false // repeat: the property in frmSysMenu.5.cs/.6.cs stands (it joins the handlers)
+#if false // repeat: the property in frmSysMenu.DocLinkProperties.cs/frmSysMenu.ControlProperties.cs stands (it joins the handlers)
         public System.Windows.Forms.ToolStripSeparator ToolStripSeparator5;
         public System.Windows.Forms.ToolStripMenuItem ToolStrip_LU54;
         public System.Windows.Forms.ToolStripSeparator ToolStripSeparator6;
@@ -115,7 +115,7 @@ namespace MiteRio
         public System.Windows.Forms.ToolStripSeparator ToolStripSeparator2;
         public System.Windows.Forms.ToolStripMenuItem ToolStrip_LS30;
         public System.Windows.Forms.ToolStripMenuItem ToolStrip_LS31;
-#if false // repeat: the property in frmSysMenu.5.cs/.6.cs stands (it joins the handlers)
+#if false // repeat: the property in frmSysMenu.DocLinkProperties.cs/frmSysMenu.ControlProperties.cs stands (it joins the handlers)
         public System.Windows.Forms.ToolStripMenuItem ToolStrip_LS20;
         public System.Windows.Forms.ToolStripMenuItem ToolStrip_LS21;
         public System.Windows.Forms.ToolStripSeparator ToolStripSeparator4;
@@ -126,12 +126,12 @@ namespace MiteRio
         /// F51 sits in the purchase report menu but is not an LS code; LinkLabel1 on the purchase
         /// report page uses the same Tag.
         /// </summary>
-#if false // repeat: the property in frmSysMenu.5.cs/.6.cs stands (it joins the handlers)
+#if false // repeat: the property in frmSysMenu.DocLinkProperties.cs/frmSysMenu.ControlProperties.cs stands (it joins the handlers)
         public System.Windows.Forms.ToolStripMenuItem ToolStrip_F51;
 #endif
         public System.Windows.Forms.ToolStripMenuItem 在庫管理帳票ToolStripMenuItem;
         public System.Windows.Forms.ToolStripMenuItem ToolStrip_LZ01;
-#if false // repeat: the property in frmSysMenu.5.cs/.6.cs stands (it joins the handlers)
+#if false // repeat: the property in frmSysMenu.DocLinkProperties.cs/frmSysMenu.ControlProperties.cs stands (it joins the handlers)
         public System.Windows.Forms.ToolStripMenuItem ToolStrip_LZ63;
         public System.Windows.Forms.ToolStripMenuItem ToolStrip_LZ61;
         public System.Windows.Forms.ToolStripMenuItem ToolStrip_LZ65;
@@ -142,7 +142,7 @@ namespace MiteRio
         public System.Windows.Forms.ToolStripMenuItem ToolStrip_LZ21;
         public System.Windows.Forms.ToolStripMenuItem ToolStrip_LZ31;
         public System.Windows.Forms.ToolStripMenuItem ToolStrip_LZ14;
-#if false // repeat: the property in frmSysMenu.5.cs/.6.cs stands (it joins the handlers)
+#if false // repeat: the property in frmSysMenu.DocLinkProperties.cs/frmSysMenu.ControlProperties.cs stands (it joins the handlers)
         public System.Windows.Forms.ToolStripMenuItem ToolStrip_LZ15;
 #endif
         /// <summary>
@@ -155,7 +155,7 @@ namespace MiteRio
         public System.Windows.Forms.ToolStripMenuItem ToolStripMenuItem_GyomuManual;
         public System.Windows.Forms.ToolStripMenuItem ToolStripMenuItem_SousaManual;
         public System.Windows.Forms.ToolStripMenuItem ToolStripMenuItem_LornefenSupport;
-#if false // repeat: the property in frmSysMenu.5.cs/.6.cs stands (it joins the handlers)
+#if false // repeat: the property in frmSysMenu.DocLinkProperties.cs/frmSysMenu.ControlProperties.cs stands (it joins the handlers)
         public System.Windows.Forms.ToolStripMenuItem ToolStripMenuItem_FAQ;
         public System.Windows.Forms.ToolStripMenuItem ToolStripMenuItem3;
         public System.Windows.Forms.ToolStripMenuItem オプションToolStripMenuItem;
@@ -186,14 +186,14 @@ namespace MiteRio
         /// </summary>
         public System.Windows.Forms.TabControl TabTyouhyou;
         public System.Windows.Forms.TabPage TabPageTyohyoUri;
-#if false // repeat: the property in frmSysMenu.5.cs/.6.cs stands (it joins the handlers)
+#if false // repeat: the property in frmSysMenu.DocLinkProperties.cs/frmSysMenu.ControlProperties.cs stands (it joins the handlers)
         public System.Windows.Forms.LinkLabel lblUriDoc_22;
 #endif
         public System.Windows.Forms.LinkLabel lblUriDoc_21;
         public System.Windows.Forms.LinkLabel lblUriDoc_9;
         public System.Windows.Forms.LinkLabel lblUriDoc_20;
         public System.Windows.Forms.LinkLabel lblUriDoc_19;
-#if false // repeat: the property in frmSysMenu.5.cs/.6.cs stands (it joins the handlers)
+#if false // repeat: the property in frmSysMenu.DocLinkProperties.cs/frmSysMenu.ControlProperties.cs stands (it joins the handlers)
         public System.Windows.Forms.LinkLabel lblUriDoc_18;
         public System.Windows.Forms.LinkLabel lblUriDoc_17;
         public System.Windows.Forms.LinkLabel lblUriDoc_16;
@@ -237,7 +237,7 @@ namespace MiteRio
         public System.Windows.Forms.LinkLabel lblZaiDoc_7;
 #endif
         public System.Windows.Forms.LinkLabel lblZaiDoc_6;
-#if false // repeat: the property in frmSysMenu.5.cs/.6.cs stands (it joins the handlers)
+#if false // repeat: the property in frmSysMenu.DocLinkProperties.cs/frmSysMenu.ControlProperties.cs stands (it joins the handlers)
         public System.Windows.Forms.LinkLabel lblZaiDoc_5;
         public System.Windows.Forms.LinkLabel lblZaiDoc_4;
         public System.Windows.Forms.LinkLabel lblZaiDoc_3;
@@ -269,13 +269,13 @@ namespace MiteRio
         public System.Windows.Forms.Button Button16;
         public System.Windows.Forms.Button Button17;
         public System.Windows.Forms.Button Button7;
-#if false // repeat: the property in frmSysMenu.5.cs/.6.cs stands (it joins the handlers)
+#if false // repeat: the property in frmSysMenu.DocLinkProperties.cs/frmSysMenu.ControlProperties.cs stands (it joins the handlers)
         public System.Windows.Forms.Button Button67;
 #endif
         public System.Windows.Forms.Button Button9;
         public System.Windows.Forms.Button Button18;
         public System.Windows.Forms.TabPage TabPageSir;
-#if false // repeat: the property in frmSysMenu.5.cs/.6.cs stands (it joins the handlers)
+#if false // repeat: the property in frmSysMenu.DocLinkProperties.cs/frmSysMenu.ControlProperties.cs stands (it joins the handlers)
         public System.Windows.Forms.Button Button48;
 #endif
         public System.Windows.Forms.Button btnSirDoc;
@@ -285,7 +285,7 @@ namespace MiteRio
         public System.Windows.Forms.Button Button4;
         public System.Windows.Forms.Button Button5;
         public System.Windows.Forms.TabPage TabPageZai;
-#if false // repeat: the property in frmSysMenu.5.cs/.6.cs stands (it joins the handlers)
+#if false // repeat: the property in frmSysMenu.DocLinkProperties.cs/frmSysMenu.ControlProperties.cs stands (it joins the handlers)
         public System.Windows.Forms.Button Button93;
         public System.Windows.Forms.Button Button92;
         public System.Windows.Forms.Button Button66;
@@ -308,7 +308,7 @@ namespace MiteRio
         public System.Windows.Forms.TabPage TabPageMst;
         public System.Windows.Forms.Button Button44;
         public System.Windows.Forms.Button Button43;
-#if false // repeat: the property in frmSysMenu.5.cs/.6.cs stands (it joins the handlers)
+#if false // repeat: the property in frmSysMenu.DocLinkProperties.cs/frmSysMenu.ControlProperties.cs stands (it joins the handlers)
         public System.Windows.Forms.Button Button20;
 #endif
         public System.Windows.Forms.Button Button22;
@@ -357,7 +357,7 @@ namespace MiteRio
         public System.Windows.Forms.Button Button76;
         public System.Windows.Forms.Button Button77;
         public System.Windows.Forms.TabPage TabPageRireki;
-#if false // repeat: the property in frmSysMenu.5.cs/.6.cs stands (it joins the handlers)
+#if false // repeat: the property in frmSysMenu.DocLinkProperties.cs/frmSysMenu.ControlProperties.cs stands (it joins the handlers)
         public System.Windows.Forms.Button Button94;
 #endif
         public System.Windows.Forms.Button Button2;
@@ -365,7 +365,7 @@ namespace MiteRio
         public System.Windows.Forms.Button Button79;
         public System.Windows.Forms.Button Button80;
         public System.Windows.Forms.Button Button81;
-#if false // repeat: the property in frmSysMenu.5.cs/.6.cs stands (it joins the handlers)
+#if false // repeat: the property in frmSysMenu.DocLinkProperties.cs/frmSysMenu.ControlProperties.cs stands (it joins the handlers)
         public System.Windows.Forms.Button Button68;
 #endif
         public System.Windows.Forms.Button Button82;
@@ -399,7 +399,7 @@ namespace MiteRio
         public System.Windows.Forms.Button btnMenuSys;
         public System.Windows.Forms.Panel pnlTitle;
         public System.Windows.Forms.Panel Panel2;
-#if false // repeat: the property in frmSysMenu.5.cs/.6.cs stands (it joins the handlers)
+#if false // repeat: the property in frmSysMenu.DocLinkProperties.cs/frmSysMenu.ControlProperties.cs stands (it joins the handlers)
         public System.Windows.Forms.Label lblSelfUserID;
 #endif
         /// <summary>
