@@ -18,7 +18,7 @@
 --    accumulation and work tables have none;
 --  * two kinds of column are counters the code never writes: R32_YUKO_SOUKO_HIN.YUKO_DATA_NO
 --    and MR*_LOG.LOG_CNTER are IDENTITY columns, placed last so that the positional
---    INSERT INTO R32_YUKO_SOUKO_HIN SELECT ... (073/CLS_D06_Jyu.8.vb) fills the others in order;
+--    INSERT INTO R32_YUKO_SOUKO_HIN SELECT ... (073/CLS_D06_Jyu.StockReservation.vb) fills the others in order;
 --  * tables filled by INSERT ... SELECT without a column list keep that column order
 --    (M65_HIN_ZAIKO_TNK, R32_YUKO_SOUKO_HIN, WC30_DEL_DENPYO).
 

@@ -4,12 +4,12 @@
 --  C03_SAIBANOYA  one row per slip class (DEN_BNR_CD) that FK01_GetSaiban / FK01_GetSaiban_Oya / FK01_GetSaiban_Jyu
 --                 is called with, plus '9' (GC_JDO_DEN_BNR_CD). SAIBANHOU 4 = EikyuRenban (FKDef.genmSaibanHou,
 --                 MDL_C22_001_Common's default): EIQ_NO 0 and DATA_NO 0 give number 1 first, no C04 row needed;
---                 MIN_NO 1, MAX_NO 0 = no upper limit (FK01.4.vb).
+--                 MIN_NO 1, MAX_NO 0 = no upper limit (FK01.SlipNumbering.vb).
 --  C06_DENKU      every DENKU_CD the code names as a literal (FK01.vb constants, SQL and Case literals), except
 --                 61W-61Z which db/50_C15.sql inserts. Signs (FKDef.genmFugoHenkan):
 --                 SUR_FUGO/TANKA_FUGO/KNG_FUGO = sign the slip forms give the stored quantity / unit price / amount
 --                 (Math.Abs(x) * FUGO, FRM_D31_001): return -1 on quantity, discount (値引) -1 on price, KNG = SUR*TANKA;
---                 ZAIK_FUGO = stock direction (ledger SUR = INSU * SUR_FUGO * ZAIK_FUGO, CLS_D11_Uri.12):
+--                 ZAIK_FUGO = stock direction (ledger SUR = INSU * SUR_FUGO * ZAIK_FUGO, CLS_D11_Uri.Ledgers.vb):
 --                 sale -1, sales return +1, purchase +1, purchase return -1, 入庫 +1, 出庫 -1;
 --                 production (CLS_D61_Prd, LZ12, F10): materials used A11 (D62 Z_ columns) -1, the lines' N_ side A12
 --                 and the finished product A13 +1; processing (CLS_D65_Mac): materials K12 -1, product K13 and return K14 +1;

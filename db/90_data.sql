@@ -1,5 +1,5 @@
 -- db/90_data.sql
--- MiteRio start-up data: the rows a program reads in FK01_Initialize (097/FK01.2.vb) before its
+-- MiteRio start-up data: the rows a program reads in FK01_Initialize (097/FK01.Startup.vb) before its
 -- main form opens, for company 0001 and for the template company 9999 (GC_DEFAULT_KAISYA_CD;
 -- the menu starts FkHb_C01 with company 9999, and C01 copies a new company from it).
 --  M02_KAISYA    company name (FK01_SetKaisyaNm, printed slips)

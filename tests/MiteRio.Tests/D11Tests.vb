@@ -120,7 +120,7 @@ Public Class D11Tests
     '==========================================================================================
     Private Const C_FLAGS As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
 
-    ' fldId(FRM_D11_001.52.vb) の明細項目番号
+    ' fldId(FRM_D11_001.Declarations.vb) の明細項目番号
     Private Const FLD_DENKU_RM As Integer = 4
     Private Const FLD_HIN_CD As Integer = 7
     Private Const FLD_SOUKO_CD As Integer = 9

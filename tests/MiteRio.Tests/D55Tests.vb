@@ -41,7 +41,7 @@ Public Class D55Tests
         FK01.gcnnMain.RunSql("UPDATE C03_SAIBANOYA SET DATA_NO = " & m_C03DataNo & ", EIQ_NO = " & m_C03EiqNo & " WHERE KAISYA_CD = '0001' AND DEN_BNR_CD = 'F'")
     End Sub
 
-    ''' <summary>画面(FRM_D55_001.9 / .10)と同じく、検収明細から整備伝票を組み立てる</summary>
+    ''' <summary>画面(FRM_D55_001.RowsAndSave / .SaveCheck)と同じく、検収明細から整備伝票を組み立てる</summary>
     Private Function NewDenpyo(ByVal PI_Ymd As String) As CLS_D55_Seibi.gtypSeibiHd
         Dim hd As New CLS_D55_Seibi.gtypSeibiHd
         hd.Initialize()
