@@ -203,7 +203,7 @@ Partial Public Class SalesDetailForm
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub FRM_M32_001_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub SalesDetailForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         Dim msg As String
 
         msg = ""

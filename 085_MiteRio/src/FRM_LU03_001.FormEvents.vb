@@ -156,7 +156,7 @@ Partial Public Class FRM_LU03_001
         End Try
     End Sub
 
-    Private Sub FRM_M32_001_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub FRM_LU03_001_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         Dim strErrMsg As String = ""
 
         Try

@@ -167,7 +167,7 @@ Partial Public Class OrderDetailForm
         End Try
     End Sub
 
-    Private Sub FRM_M32_001_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub OrderDetailForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         Dim strErrMsg As String = ""
 
         Try

@@ -193,7 +193,7 @@ Partial Public Class FRM_LZ01_001
 	''' <param name="sender"></param>
 	''' <param name="e"></param>
 	''' <remarks></remarks>
-	Private Sub FRM_M32_001_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+	Private Sub FRM_LZ01_001_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
 		Dim sMsg As String = ""
 		'条件を変更する可能性のある処理　開始
 		FK01.FK01_WriteUnyoInfo("LZ01", FK01.gstrInpMan, "ZenkaiJokenNm", cboJoken.SelectedItem.Text, sMsg, True, True, "", "", "", "")

@@ -22,7 +22,7 @@ Partial Public Class ProductionDetailForm
     ''' FORM CLOSINGイベント
     ''' </summary>
     ''' <remarks></remarks>
-    Private Sub FRM_M32_001_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub ProductionDetailForm_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
         Const FURI_NAME As String = ""
 

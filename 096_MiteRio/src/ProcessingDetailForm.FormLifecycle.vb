@@ -182,7 +182,7 @@ Partial Public Class ProcessingDetailForm
         End Try
     End Sub
 
-    Private Sub FRM_M32_001_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub ProcessingDetailForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
         Dim errMsg As String = ""
 
         Try
