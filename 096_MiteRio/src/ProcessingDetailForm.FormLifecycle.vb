@@ -158,7 +158,7 @@ Partial Public Class ProcessingDetailForm
         End Try
     End Sub
 
-    Private Sub FRM_LZ65_001_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub ProcessingDetailForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim errMsg As String = ""
 
         Try
@@ -214,7 +214,7 @@ Partial Public Class ProcessingDetailForm
         End If
     End Sub
 
-    Private Sub FRM_LZ65_001_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
+    Private Sub ProcessingDetailForm_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         ' F1 starts a search only when no dropdown is open and the form is enabled. The handler is
         ' called with Nothing for both arguments.
         If Not CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) AndAlso Me.Enabled Then
