@@ -231,7 +231,7 @@ Partial Public Class CostSummaryForm
         End Try
 
     End Sub
-    Private Sub FRM_LZ65_002_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub CostSummaryForm_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
 
         '▽▽　明細表のように明細項目を持つもの（検索系）の場合 ▽▽'
         If CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) = False AndAlso Me.Enabled Then
