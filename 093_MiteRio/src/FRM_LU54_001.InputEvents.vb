@@ -30,12 +30,12 @@ Partial Public Class FRM_LU54_001
 
 #End Region
   '========================================================================================
-  '   関数名  ：txtJyuNo_DropDownOpening
+  '   関数名  ：txtDenNo_DropDownOpening
   '   機能    ：伝票番号コントロールをダウンロップした時、選択ボタンイベント処理を呼び出す。
   '   返り値  ：
   '   機能説明：
   '========================================================================================
-  Private Sub txtJyuNo_DropDownOpening(sender As Object, e As DropDownOpeningEventArgs) Handles txtDenNoFr.DropDownOpening, txtDenNoTo.DropDownOpening
+  Private Sub txtDenNo_DropDownOpening(sender As Object, e As DropDownOpeningEventArgs) Handles txtDenNoFr.DropDownOpening, txtDenNoTo.DropDownOpening
     ' The built-in drop-down is cancelled and F4 is passed on instead, so the button opens the
     ' same search dialog as the keys and obeys the same read-only check.
     e.Cancel = True
@@ -172,7 +172,7 @@ Partial Public Class FRM_LU54_001
   '   機能説明:なし
   '   備考    :なし
   '========================================================================================
-  Private Sub txtJyuNoFr_Validated(sender As Object, e As EventArgs) Handles txtDenNoFr.Validated
+  Private Sub txtDenNoFr_Validated(sender As Object, e As EventArgs) Handles txtDenNoFr.Validated
     ' The From and To values are compared as strings, not numbers. With From "9" and To "10", "10"
     ' sorts first, so To becomes "9". An empty To sorts below any From and is filled with it.
     txtDenNoFr.Text = Trim(txtDenNoFr.Text)
@@ -187,7 +187,7 @@ Partial Public Class FRM_LU54_001
   '   機能説明:なし
   '   備考    :なし
   '========================================================================================
-  Private Sub txtJyuNoTo_Validated(sender As Object, e As EventArgs) Handles txtDenNoTo.Validated
+  Private Sub txtDenNoTo_Validated(sender As Object, e As EventArgs) Handles txtDenNoTo.Validated
     ' This value is only trimmed. A To below From typed afterwards is left as it is, because the
     ' range is corrected only when From is validated.
     txtDenNoTo.Text = Trim(txtDenNoTo.Text)
