@@ -569,7 +569,7 @@ Partial Public Class FRM_LU54_001
     ''' </summary>
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
-    Private Sub txtNoukiYmdFr_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtDenYmdFr.Validated
+    Private Sub txtDenYmdFr_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtDenYmdFr.Validated
         Dim ObjFr As Ctl_GcColorDate = txtDenYmdFr
         Dim ObjTo As Ctl_GcColorDate = txtDenYmdTo
 
