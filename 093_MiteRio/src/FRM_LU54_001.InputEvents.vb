@@ -472,7 +472,7 @@ Partial Public Class FRM_LU54_001
   '   機能説明:なし
   '   備考    :なし
   '========================================================================================
-  Private Sub radJyuNoGokei_CheckedChanged(sender As Object, e As EventArgs) _
+  Private Sub radTaisyo_CheckedChanged(sender As Object, e As EventArgs) _
               Handles radJyu.CheckedChanged,
                       radUri.CheckedChanged,
                       radHtu.CheckedChanged,
