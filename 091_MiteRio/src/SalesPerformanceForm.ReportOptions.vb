@@ -507,7 +507,7 @@ Partial Public Class SalesPerformanceForm
         End If
     End Sub
 
-    Private Sub txtKikanCdFr_Validated(sender As Object, e As EventArgs) Handles txtKikanFr.Validated
+    Private Sub txtKikanFr_Validated(sender As Object, e As EventArgs) Handles txtKikanFr.Validated
         '第1範囲開始サイクル
         '第2範囲開始サイクル(文字列と日付はトランザクションに設定)
         Dim ret As Integer = 0 '戻り値
@@ -540,7 +540,7 @@ Partial Public Class SalesPerformanceForm
         End If
     End Sub
 
-    Private Sub txtKikanCd2Fr_Validated(sender As Object, e As EventArgs) Handles txtKikanFr2.Validated
+    Private Sub txtKikanFr2_Validated(sender As Object, e As EventArgs) Handles txtKikanFr2.Validated
         ' This orders the fiscal period pair by text as well. It runs only when the user leaves
         ' the box, not when the start-date lookup fills it.
         If txtKikanTo2.Text < txtKikanFr2.Text Then
