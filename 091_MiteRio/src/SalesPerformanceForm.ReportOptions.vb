@@ -466,7 +466,7 @@ Partial Public Class SalesPerformanceForm
     End Sub
 
     '期間指定
-    Private Sub radTyohyo_SelectedKikanChanged(sender As Object, e As EventArgs) Handles chkKikanSiyo.CheckedChanged
+    Private Sub chkKikanSiyo_CheckedChanged(sender As Object, e As EventArgs) Handles chkKikanSiyo.CheckedChanged
         ' The period boxes are disabled rather than cleared, so their values stay when the option
         ' is turned off. The start-date handler may still refill them while they are disabled.
         If chkKikanSiyo.Checked Then
