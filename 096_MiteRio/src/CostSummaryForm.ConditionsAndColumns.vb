@@ -397,7 +397,7 @@ Partial Public Class CostSummaryForm
     End Sub
 
     '単価
-    Private Sub txtTankaFr_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtGenTankaFr.Validated
+    Private Sub txtGenTankaFr_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtGenTankaFr.Validated
 
         If txtGenTankaFr.Value.HasValue = True Then
             If txtGenTankaTo.Value.HasValue = True Then
@@ -410,7 +410,7 @@ Partial Public Class CostSummaryForm
     End Sub
 
     '金額
-    Private Sub txtKinFr_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtGenkaFr.Validated
+    Private Sub txtGenkaFr_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtGenkaFr.Validated
 
         If txtGenkaFr.Value.HasValue = True Then
             If txtGenkaTo.Value.HasValue = True Then
