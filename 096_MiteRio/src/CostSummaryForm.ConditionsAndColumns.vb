@@ -352,7 +352,7 @@ Partial Public Class CostSummaryForm
     End Sub
 
     '受注NO-FROM
-    Private Sub txtJyuNoFr_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles OrderNoFromBox.Validated
+    Private Sub OrderNoFromBox_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles OrderNoFromBox.Validated
 
         OrderNoFromBox.Text = Trim(OrderNoFromBox.Text)
         ' OrderNoTo is changed only when it sorts before OrderNoFrom. Padding both to nine
@@ -364,7 +364,7 @@ Partial Public Class CostSummaryForm
     End Sub
 
     '受注NO-TO
-    Private Sub txtJyuNoTo_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles OrderNoToBox.Validated
+    Private Sub OrderNoToBox_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles OrderNoToBox.Validated
 
         OrderNoToBox.Text = Trim(OrderNoToBox.Text)
 
