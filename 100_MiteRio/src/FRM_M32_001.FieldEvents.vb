@@ -544,7 +544,7 @@ Partial Public Class FRM_M32_001
         End If
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnMail.Click
+    Private Sub btnMail_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnMail.Click
         If Trim(txtMail.Text) <> "" Then
             Process.Start("mailto:" & txtMail.Text)
         End If

@@ -521,7 +521,7 @@ Partial Public Class FRM_M42_001
     '　概要:
     '　備考：
     '******************************************************************************
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMail.Click
+    Private Sub btnMail_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMail.Click
         Try
             If Trim(txtMail.Text) <> "" Then
                 ' The mailto: prefix makes the shell open the default mail client addressed to
