@@ -384,7 +384,7 @@ Partial Public Class FRM_M32_001
     ''' This handler, including txtItiranNum's KeyDownArrow event, sends every grid-editor key to
     ''' FncItiranKeyDown and discards its return value.
     ''' </summary>
-    Private Sub txtJigyouCd_KeyDown(sender As Object, e As KeyEventArgs) Handles _
+    Private Sub ItiranEditor_KeyDown(sender As Object, e As KeyEventArgs) Handles _
         txtItiranMstCd.KeyDown,
         txtItiranStr.KeyDown,
         txtItiranCd.KeyDown,

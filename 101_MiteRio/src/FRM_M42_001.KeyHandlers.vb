@@ -352,7 +352,7 @@ Partial Public Class FRM_M42_001
     '
     ' 備考      :
     '----------------------------------------------------------------------
-    Private Sub txtJigyouCd_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtItiranMstCd.KeyDown, txtItiranStr.KeyDown, txtItiranCd.KeyDown,
+    Private Sub ItiranEditor_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtItiranMstCd.KeyDown, txtItiranStr.KeyDown, txtItiranCd.KeyDown,
                                                                                                                          txtItiranNum.KeyDown, txtItiranNum.KeyDownArrow, txtItiranDate.KeyDown,
                                                                                                                          cboItiranCombo.KeyDown, cboItiranKeisyoNm.KeyDown, txtItiranBugyoHjo.KeyDown,
                                                                                                                          txtItiranYayoiHjo.KeyDown, txtItiranBugyoTorisk.KeyDown, txtItiranDaijinHjo.KeyDown

@@ -194,7 +194,7 @@ Partial Public Class FRM_M52_001
         End Try
     End Sub
 
-    Private Sub txtJigyouCd_KeyDown(sender As Object, e As KeyEventArgs) Handles txtItiranMstCd.KeyDown, txtItiranNum.KeyDown, txtItiranCd.KeyDown, txtItiranStr.KeyDown, txtItiranDate.KeyDown, txtItiranBugyoKmk.KeyDown, txtItiranBugyoHjo.KeyDown, txtItiranDaijinKmk.KeyDown, txtItiranDaijinHjo.KeyDown, txtItiranYayoiHjo.KeyDown, cboItiranCombo.KeyDown, cboItiranSurTaniNm.KeyDown, cboItiranTankaKbnNm.KeyDown, cboItiranGTankaKbnNm.KeyDown
+    Private Sub ItiranEditor_KeyDown(sender As Object, e As KeyEventArgs) Handles txtItiranMstCd.KeyDown, txtItiranNum.KeyDown, txtItiranCd.KeyDown, txtItiranStr.KeyDown, txtItiranDate.KeyDown, txtItiranBugyoKmk.KeyDown, txtItiranBugyoHjo.KeyDown, txtItiranDaijinKmk.KeyDown, txtItiranDaijinHjo.KeyDown, txtItiranYayoiHjo.KeyDown, cboItiranCombo.KeyDown, cboItiranSurTaniNm.KeyDown, cboItiranTankaKbnNm.KeyDown, cboItiranGTankaKbnNm.KeyDown
         FncItiranKeyDown(sender, e)
     End Sub
 
