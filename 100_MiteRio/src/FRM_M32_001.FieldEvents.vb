@@ -78,7 +78,7 @@ Partial Public Class FRM_M32_001
     ''' Select Case True runs only the first matching case. A non-empty txtKaisyuCdTudo falls
     ''' through to no case and just moves focus.
     ''' </summary>
-    Private Sub txtKaisyuCd1_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtHonketKaisyuCd.KeyDown, txtKaisyuCd1.KeyDown, txtKaisyuCd2.KeyDown, txtKaisyuCd3.KeyDown, txtChuketKaisyuCd.KeyDown, txtKaisyuCdTudo.KeyDown
+    Private Sub txtKaisyuCd_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtHonketKaisyuCd.KeyDown, txtKaisyuCd1.KeyDown, txtKaisyuCd2.KeyDown, txtKaisyuCd3.KeyDown, txtChuketKaisyuCd.KeyDown, txtKaisyuCdTudo.KeyDown
         Dim bolSansyo_Enabled As Boolean
         bolSansyo_Enabled = False
         If e.KeyCode = Keys.Enter Then

@@ -100,7 +100,7 @@ Partial Public Class FRM_M42_001
     '　概要:
     '　備考：
     '******************************************************************************
-    Private Sub txtKaisyuCd1_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles txtKaisyuCd1.KeyDown, txtKaisyuCd2.KeyDown, txtKaisyuCd3.KeyDown, txtKaisyuCdTudo.KeyDown
+    Private Sub txtKaisyuCd_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles txtKaisyuCd1.KeyDown, txtKaisyuCd2.KeyDown, txtKaisyuCd3.KeyDown, txtKaisyuCdTudo.KeyDown
         Dim blnShSansyo As Boolean = False
         If e.KeyCode = Keys.Enter Then
             'Enterキー
