@@ -69,7 +69,7 @@ Partial Public Class FRM_M21_001
     End Sub
 
     '分類ラジオボタン変更イベント
-    Private Sub radTaisyo1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles radTkBnr.CheckedChanged, radSkBnr.CheckedChanged, radHnBnr1.CheckedChanged, radHnBnr2.CheckedChanged, radHnBnr3.CheckedChanged _
+    Private Sub radTaisyo_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles radTkBnr.CheckedChanged, radSkBnr.CheckedChanged, radHnBnr1.CheckedChanged, radHnBnr2.CheckedChanged, radHnBnr3.CheckedChanged _
                                                                                                            , radHnBnr4.CheckedChanged, radHnBnr5.CheckedChanged, radHnBnr6.CheckedChanged _
                                                                                                            , radSoBnr.CheckedChanged, radTiku.CheckedChanged, radTani.CheckedChanged _
                                                                                                            , radKeisyo.CheckedChanged, radMitTeki.CheckedChanged, radTekiyou.CheckedChanged _
