@@ -352,7 +352,7 @@ Partial Public Class CostSummaryForm
     End Sub
 
     '受注NO-FROM
-    Private Sub txtJyuNoFr_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles OrderNoFromBox.Validated
+    Private Sub OrderNoFromBox_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles OrderNoFromBox.Validated
 
         OrderNoFromBox.Text = Trim(OrderNoFromBox.Text)
         ' OrderNoTo is changed only when it sorts before OrderNoFrom. Padding both to nine
@@ -364,7 +364,7 @@ Partial Public Class CostSummaryForm
     End Sub
 
     '受注NO-TO
-    Private Sub txtJyuNoTo_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles OrderNoToBox.Validated
+    Private Sub OrderNoToBox_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles OrderNoToBox.Validated
 
         OrderNoToBox.Text = Trim(OrderNoToBox.Text)
 
@@ -397,7 +397,7 @@ Partial Public Class CostSummaryForm
     End Sub
 
     '単価
-    Private Sub txtTankaFr_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtGenTankaFr.Validated
+    Private Sub txtGenTankaFr_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtGenTankaFr.Validated
 
         If txtGenTankaFr.Value.HasValue = True Then
             If txtGenTankaTo.Value.HasValue = True Then
@@ -410,7 +410,7 @@ Partial Public Class CostSummaryForm
     End Sub
 
     '金額
-    Private Sub txtKinFr_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtGenkaFr.Validated
+    Private Sub txtGenkaFr_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtGenkaFr.Validated
 
         If txtGenkaFr.Value.HasValue = True Then
             If txtGenkaTo.Value.HasValue = True Then
