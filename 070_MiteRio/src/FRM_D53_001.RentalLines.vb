@@ -48,7 +48,7 @@ Partial Public Class FRM_D53_001
                 sIme_YMD = Com06_DDto99(PI_HenkData.END_YMD)
             Else
                 '締日取得
-                iRet = CalcKikanFrom(PI_HenkData.END_YMD, sIme_YMD, PO_ErrMsg)
+                iRet = CalcKonSimeYmd(PI_HenkData.END_YMD, sIme_YMD, PO_ErrMsg)
                 If iRet <> 0 Then
                     Exit Try
                 End If

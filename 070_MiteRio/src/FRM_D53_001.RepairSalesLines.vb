@@ -218,7 +218,7 @@ Partial Public Class FRM_D53_001
     ''' <param name="PO_KonSimeYmd">[OUT]今回請求締め日</param>
     ''' <param name="PO_ErrMsg">[OUT]エラーメッセージ</param>
     ''' <returns>0:正常、0以外異常</returns>
-    Public Function CalcKikanFrom(ByVal PI_KijunYmd As String,
+    Public Function CalcKonSimeYmd(ByVal PI_KijunYmd As String,
                                   ByRef PO_KonSimeYmd As String,
                                   ByRef PO_ErrMsg As String) As Integer
 

@@ -255,7 +255,7 @@ Exit_Function:
             End If
 
             '前回締日算出
-            If CalcKikanFrom(PI_HenkData.HENK_YMD, SireSimeYmd, PO_ErrMsg) <> 0 Then
+            If CalcKonSimeYmd(PI_HenkData.HENK_YMD, SireSimeYmd, PO_ErrMsg) <> 0 Then
                 GoTo Exit_Function
             End If
 

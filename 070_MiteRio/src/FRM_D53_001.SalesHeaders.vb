@@ -42,7 +42,7 @@ Partial Public Class FRM_D53_001
 
             ' strKikanFrom is the basis for SIME_YMD below. A failure here leaves the result at
             ' -255.
-            If Me.CalcKikanFrom(PI_HenkYmd, strKikanFrom, PO_ErrMsg) <> 0 Then
+            If Me.CalcKonSimeYmd(PI_HenkYmd, strKikanFrom, PO_ErrMsg) <> 0 Then
             '期間FROM算出関数
                 Exit Try
 
@@ -275,13 +275,13 @@ Partial Public Class FRM_D53_001
             End If
 
             ' For per-transaction billing the closing date is derived from the slip date itself.
-            ' Otherwise the period start from CalcKikanFrom is stored as is, without the
+            ' Otherwise the period start from CalcKonSimeYmd is stored as is, without the
             ' Com06_DDto99 step used for the credit header.
             If g_Toksk.SIME_TYPE = FKDef.genmSimeType.Tudo Then
                 PO_UriHd.SIME_YMD = Com06.Com06_DDto99(PO_UriHd.DEN_YMD)
             Else
                 Dim strSimeKikan As String = ""
-                If Me.CalcKikanFrom(PO_UriHd.DEN_YMD, strSimeKikan, PO_ErrMsg) <> 0 Then
+                If Me.CalcKonSimeYmd(PO_UriHd.DEN_YMD, strSimeKikan, PO_ErrMsg) <> 0 Then
                     '期間FROM算出関数
                     Exit Try
                 End If
@@ -602,7 +602,7 @@ Partial Public Class FRM_D53_001
                 PO_UriHd.SIME_YMD = Com06.Com06_DDto99(PI_DataHd.URI_YMD)
             Else
                 Dim strSimeKikan As String = ""
-                If Me.CalcKikanFrom(PI_DataHd.URI_YMD, strSimeKikan, PO_ErrMsg) <> 0 Then
+                If Me.CalcKonSimeYmd(PI_DataHd.URI_YMD, strSimeKikan, PO_ErrMsg) <> 0 Then
                     '期間FROM算出関数
                     Exit Try
                 End If

@@ -538,7 +538,7 @@ Partial Public Class FRM_D53_001
             Else
 
                 '入力した契約解除日（契約区切り日付）が属する請求対象期間の開始年月日を求める: 戻り値）strSimeYmdFrom
-                If CalcKikanFrom(PI_LeaseEndYmd, strSimeYmdFrom, PO_ErrMsg) <> 0 Then
+                If CalcKonSimeYmd(PI_LeaseEndYmd, strSimeYmdFrom, PO_ErrMsg) <> 0 Then
                     Exit Try
                 End If
             End If

@@ -774,7 +774,7 @@ Partial Public Class FRM_D57_001
                 PO_UriHd.SIME_YMD = Com06_DDto99(PI_DataHd.URI_YMD)
             Else
                 Dim sSimeYmd As String = ""
-                If CalcKikanFrom(PI_DataHd.URI_YMD, sSimeYmd, PO_ErrMsg) <> 0 Then Exit Try
+                If CalcKonSimeYmd(PI_DataHd.URI_YMD, sSimeYmd, PO_ErrMsg) <> 0 Then Exit Try
                 PO_UriHd.SIME_YMD = sSimeYmd
             End If
             ' SIME_YMD_INIT keeps the closing date as it was first computed, next to SIME_YMD.
@@ -847,7 +847,7 @@ Partial Public Class FRM_D57_001
     '返り値    : 0          - 正常終了
     '            0以外      - 異常終了
     '**************************************************************************
-    Public Function CalcKikanFrom(ByVal PI_KijunYmd As String, _
+    Public Function CalcKonSimeYmd(ByVal PI_KijunYmd As String, _
                                   ByRef PO_KonSimeYmd As String, _
                                   ByRef PO_ErrMsg As String) As Integer
         '戻り値
