@@ -245,7 +245,7 @@ Exit_Function:
 
         Try
             PO_ErrMsg = ""
-            Dim SireSimeYmd As String = "" '仕入締日
+            Dim KonSimeYmd As String = "" '仕入締日
 
             ' For this customer closing type, the method returns success without filling or
             ' initialising PO_UriBd.
@@ -255,13 +255,13 @@ Exit_Function:
             End If
 
             '前回締日算出
-            If CalcKonSimeYmd(PI_HenkData.HENK_YMD, SireSimeYmd, PO_ErrMsg) <> 0 Then
+            If CalcKonSimeYmd(PI_HenkData.HENK_YMD, KonSimeYmd, PO_ErrMsg) <> 0 Then
                 GoTo Exit_Function
             End If
 
             Dim kikanTo As String = ""
             '締期間To(前回締日)算出
-            If FK23Uri.Calc_PreSimeYmd(SireSimeYmd,
+            If FK23Uri.Calc_PreSimeYmd(KonSimeYmd,
                                         g_Toksk.SIME_YMD1,
                                         g_Toksk.CHUKET_MD,
                                         g_Toksk.HONKET_MD,
