@@ -201,9 +201,9 @@ Partial Public Class FRM_D53_001
     '   引数：なし
     '   戻値：なし
     ' ---------------------------------------------------------------
-    Private Sub radSimeYmdFirst_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkKensyuKakutei.CheckedChanged
+    Private Sub chkKensyuKakutei_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkKensyuKakutei.CheckedChanged
 
-        Const ThisMethodName As String = "radSimeYmdFirst_CheckedChanged"
+        Const ThisMethodName As String = "chkKensyuKakutei_CheckedChanged"
         Dim ErrMessage As String = ""
 
         Try
