@@ -373,7 +373,7 @@ Partial Public Class FRM_D53_001
             Case txtGenbaCd.Name
                 txtGenbaCd_KeyDown(sender, ee)
             Case txtSoukoCd.Name
-                txtHikSoukoCd_KeyDown(sender, ee)
+                txtSoukoCd_KeyDown(sender, ee)
             Case txtTanCd.Name
                 txtTanCd_KeyDown(sender, ee)
             Case txtHanbai1HinCd.Name
@@ -480,7 +480,7 @@ Partial Public Class FRM_D53_001
                 Case txtGenbaCd.Name
                     txtGenbaCd_KeyDown(sender, ek)
                 Case txtSoukoCd.Name
-                    txtHikSoukoCd_KeyDown(sender, ek)
+                    txtSoukoCd_KeyDown(sender, ek)
                 Case txtTanCd.Name
                     txtTanCd_KeyDown(sender, ek)
                 Case txtHanbai1HinCd.Name

@@ -17,7 +17,7 @@ Partial Public Class FRM_D53_001
     '   引数：なし
     '   戻値：なし
     ' -------------------------------------------------------------------------
-    Private Sub txtHikSoukoCd_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtSoukoCd.KeyDown
+    Private Sub txtSoukoCd_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtSoukoCd.KeyDown
 
         Select Case e.KeyCode
             Case System.Windows.Forms.Keys.Return
@@ -27,7 +27,7 @@ Partial Public Class FRM_D53_001
                     e.Handled = True
                     ' Validating runs first. An unknown code is cleared there, so both an
                     ' empty field and a wrong code end up empty and open the search below.
-                    txtHikSoukoCd_Validating(sender, Nothing)
+                    txtSoukoCd_Validating(sender, Nothing)
                     ' In Add_1 mode only, Enter on an empty warehouse code opens the search. A
                     ' valid code just moves focus on.
                     If Trim(txtSoukoCd.Text) = "" Then
@@ -54,7 +54,7 @@ Partial Public Class FRM_D53_001
                                 ' second time.
                                 CType(txtSoukoCd, GrapeCity.Win.Editors.EditBase).Modified = False
                                 lblSoukoRm.Text = .SOUKO_RM
-                                txtHikSoukoCd_Validating(txtSoukoCd, Nothing)
+                                txtSoukoCd_Validating(txtSoukoCd, Nothing)
 
                             End With
                         End If
@@ -97,7 +97,7 @@ Partial Public Class FRM_D53_001
                     ' its first check and does not search the code a second time.
                     CType(txtSoukoCd, GrapeCity.Win.Editors.EditBase).Modified = False
                     lblSoukoRm.Text = .SOUKO_RM
-                    txtHikSoukoCd_Validating(txtSoukoCd, Nothing)
+                    txtSoukoCd_Validating(txtSoukoCd, Nothing)
                 End With
 
         End Select
@@ -110,7 +110,7 @@ Partial Public Class FRM_D53_001
     '   引数：なし
     '   戻値：なし
     ' -------------------------------------------------------------------------
-    Private Sub txtHikSoukoCd_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtSoukoCd.Validating
+    Private Sub txtSoukoCd_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtSoukoCd.Validating
 
         With CType(txtSoukoCd, GrapeCity.Win.Editors.EditBase)
 
