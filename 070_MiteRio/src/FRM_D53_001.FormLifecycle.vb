@@ -331,7 +331,7 @@ Partial Public Class FRM_D53_001
                                     txtKensyuNo_KeyDown(sender, eNew)
                             End Select
                             Me.ActiveControl = btnHyoji
-                            btnSearch_Click(Nothing, Nothing)
+                            btnHyoji_Click(Nothing, Nothing)
                         End If
                 End Select
         End Select

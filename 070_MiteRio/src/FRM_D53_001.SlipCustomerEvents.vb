@@ -626,7 +626,7 @@ ProcEnd:
     ''' Runs the display button: it copies the screen values into m_Target, then moves Add_1 to
     ''' Add_2, Edit_1 to Edit_2, and any other mode to Delete_2.
     ''' </summary>
-    Private Sub btnSearch_Click(sender As Object, e As EventArgs) Handles btnHyoji.Click
+    Private Sub btnHyoji_Click(sender As Object, e As EventArgs) Handles btnHyoji.Click
         Dim strErrMsg As String = ""
         Try
 
