@@ -546,7 +546,7 @@ Partial Public Class FRM_D57_001
                             txtKensyuNo_KeyDown(sender, kEnt)
                     End Select
                     Me.ActiveControl = btnHyoji
-                    btnSearch_Click(Nothing, Nothing)
+                    btnHyoji_Click(Nothing, Nothing)
                 End If
         End Select
     End Sub

@@ -557,7 +557,7 @@ Partial Public Class FRM_D57_001
 
     ''' <summary>検索ボタン押下処理</summary>
     ''' <remarks></remarks>
-    Private Sub btnSearch_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnHyoji.Click
+    Private Sub btnHyoji_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnHyoji.Click
 
         Dim sMsg As String = ""
         Try
