@@ -731,7 +731,7 @@ Partial Public Class FRM_D53_001
             ' that span.
             myProcess.WaitForExit()
             ' Both flags are cleared after a normal exit, which makes the clean-up block in
-            ' FRM_D06_001_AfterBgwKick skip.
+            ' FRM_D53_001_AfterBgwKick skip.
             m_BgKick_WithWait.IsKickOk = False
             m_BgKick_WithWait.IsEntryOk = False
 
@@ -766,7 +766,7 @@ Partial Public Class FRM_D53_001
 
     End Sub
 
-    Private Sub FRM_D06_001_AfterBgwKick(ByRef sender As Object) Handles Me.AfterBgwKick
+    Private Sub FRM_D53_001_AfterBgwKick(ByRef sender As Object) Handles Me.AfterBgwKick
         Dim sErrMsg As String = ""
         Dim ClearFlg As Boolean = False
 
