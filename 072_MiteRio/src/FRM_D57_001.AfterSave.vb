@@ -28,7 +28,7 @@ Partial Public Class FRM_D57_001
 
 #Region "AfterBgwKousin"
 
-    Private Sub FRM_D53_001_AfterBgwKousin(ByRef sender As Object) Handles Me.AfterBgwKousin
+    Private Sub FRM_D57_001_AfterBgwKousin(ByRef sender As Object) Handles Me.AfterBgwKousin
         Dim strMsg As String = ""
         Dim ErrFlg As Boolean = False
         Try
@@ -352,7 +352,7 @@ Partial Public Class FRM_D57_001
 
     End Sub
 
-    Private Sub FRM_D06_001_AfterBgwKick(ByRef sender As Object) Handles Me.AfterBgwKick
+    Private Sub FRM_D57_001_AfterBgwKick(ByRef sender As Object) Handles Me.AfterBgwKick
 
         Dim strMsg As String = ""
         Dim ErrFlg As Boolean = False
