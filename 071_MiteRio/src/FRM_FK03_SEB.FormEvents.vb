@@ -163,7 +163,7 @@ RtnLbl:
         Return intRtn
     End Function
 
-    Private Sub FRM_FK03_NSK_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FRM_FK03_SEB_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim strErrMsg As String = ""
         Dim str1 As String = ""
 
@@ -233,7 +233,7 @@ RtnLbl:
         m_IsFirstCall = False
     End Sub
 
-    Private Sub FRM_FK03_NSK_EnabledChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.EnabledChanged
+    Private Sub FRM_FK03_SEB_EnabledChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.EnabledChanged
         If Me.Enabled Then
             Me.Cursor = Cursors.Default
             Ani_ProgressRev1.EndDsp()
@@ -243,7 +243,7 @@ RtnLbl:
         End If
     End Sub
 
-    Private Sub FRM_FK03_NSK_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub FRM_FK03_SEB_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         ' Each shortcut acts only while its button is enabled. Otherwise Handled stays False and
         ' the key passes on. Alt+A selects all rows and Alt+C clears the selection.
         Select Case e.KeyCode
@@ -310,7 +310,7 @@ RtnLbl:
     End Sub
 
     ' この画面専用の操作キャンセルする。
-    Private Sub FRM_FK03_NSK_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub FRM_FK03_SEB_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Select Case e.CloseReason
             Case CloseReason.FormOwnerClosing,
                  CloseReason.MdiFormClosing,
@@ -348,7 +348,7 @@ RtnLbl:
     ''' Settings are written only when Load has run and set the section name. Errors are swallowed
     ''' so that disposal itself never throws.
     ''' </summary>
-    Private Sub FRM_FK03_NSK_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+    Private Sub FRM_FK03_SEB_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
         Try
             If m_ds IsNot Nothing Then
                 m_ds.Dispose()
