@@ -455,7 +455,7 @@ Partial Public Class CLS_D06_Jyu
             Dim chkflg As Boolean = True
             Dim lineCnt As Integer = 0
             'START 2017.04.07 消費税課税のデータ作成を追加
-            Dim allZeiMisei As Decimal = 0D
+            Dim totalKin As Decimal = 0D
             ' An empty Bd leaves chkflg True, so the header is stored with SYUKKA_ALL_FL 1,
             ' TOTAL_KIN 0 and LINE_CNT 0. A Bd of Nothing throws and ends in -255.
             For i = 0 To PI_HdStruct.Bd.Count - 1
@@ -473,7 +473,7 @@ Partial Public Class CLS_D06_Jyu
                     If Not PI_HdStruct.Bd(i).DelChk Then
                         'START 20170602 No.64 集計表の請求金額計算時、請求非対象も請求対象となっていた不具合に対応
                         'START 20170529 No.50 ヘッダの消費税税込額を修正
-                        allZeiMisei += PI_HdStruct.Bd(i).ZEIOFF + PI_HdStruct.Bd(i).IKKATUZEI + PI_HdStruct.Bd(i).KihonLine.ZEIOFF + PI_HdStruct.Bd(i).KihonLine.IKKATUZEI
+                        totalKin += PI_HdStruct.Bd(i).ZEIOFF + PI_HdStruct.Bd(i).IKKATUZEI + PI_HdStruct.Bd(i).KihonLine.ZEIOFF + PI_HdStruct.Bd(i).KihonLine.IKKATUZEI
                         'END 20170529 No.50 ヘッダの消費税税込額を修正
                         'END 20170602 No.64
                     End If
@@ -497,7 +497,7 @@ Partial Public Class CLS_D06_Jyu
             '************************************
             '全請求金額、ボディ行数取得
             '************************************
-            sb.AppendLine(" " & allZeiMisei & ", ")
+            sb.AppendLine(" " & totalKin & ", ")
             sb.AppendLine(" " & lineCnt & ", ")
             '*********************************************
             'END 2017.04.07
@@ -624,7 +624,7 @@ Partial Public Class CLS_D06_Jyu
             Dim chkflg As Boolean = True
             Dim lineCnt As Integer = 0
             'START 2017.04.07 消費税課税のデータ作成を追加
-            Dim allZeiMisei As Decimal = 0D
+            Dim totalKin As Decimal = 0D
             For i = 0 To PI_HdStruct.Bd.Count - 1
                 ' Unlike the insert, lines with DelChk set do not clear chkflg here, because the
                 ' shipping test also requires Not DelChk.
@@ -639,7 +639,7 @@ Partial Public Class CLS_D06_Jyu
                     If Not PI_HdStruct.Bd(i).DelChk Then
                         'START 20170602 No.64 集計表の請求金額計算時、請求非対象も請求対象となっていた不具合に対応
                         'START 20170529 No.50 ヘッダの消費税税込額を修正
-                        allZeiMisei += PI_HdStruct.Bd(i).ZEIOFF + PI_HdStruct.Bd(i).IKKATUZEI + PI_HdStruct.Bd(i).KihonLine.ZEIOFF + PI_HdStruct.Bd(i).KihonLine.IKKATUZEI
+                        totalKin += PI_HdStruct.Bd(i).ZEIOFF + PI_HdStruct.Bd(i).IKKATUZEI + PI_HdStruct.Bd(i).KihonLine.ZEIOFF + PI_HdStruct.Bd(i).KihonLine.IKKATUZEI
                         'END 20170529 No.50 ヘッダの消費税税込額を修正
                         'END 20170602 No.64
                     End If
@@ -661,7 +661,7 @@ Partial Public Class CLS_D06_Jyu
             sb.AppendLine(" SYUKKA_ALL_FL = " & If(chkflg, 1, 0) & ", ")
             '************************************
             '全請求金額、ボディ行数取得
-            sb.AppendLine(" TOTAL_KIN = " & allZeiMisei & ", ")
+            sb.AppendLine(" TOTAL_KIN = " & totalKin & ", ")
             sb.AppendLine(" LINE_CNT = " & lineCnt & ", ")
             '*********************************************
             'END 2017.04.07
