@@ -452,21 +452,21 @@ Partial Public Class CLS_D06_Jyu
             '　　ボディに伝票区分残がないか
             '　　　OR　残の行の出荷フラグに未出荷のものがないか
             '　→上記フラグのチェックが一つでもある場合、全出荷ではない
-            Dim chkflg As Boolean = True
+            Dim syukkaAllFl As Boolean = True
             Dim lineCnt As Integer = 0
             'START 2017.04.07 消費税課税のデータ作成を追加
             Dim totalKin As Decimal = 0D
-            ' An empty Bd leaves chkflg True, so the header is stored with SYUKKA_ALL_FL 1,
+            ' An empty Bd leaves syukkaAllFl True, so the header is stored with SYUKKA_ALL_FL 1,
             ' TOTAL_KIN 0 and LINE_CNT 0. A Bd of Nothing throws and ends in -255.
             For i = 0 To PI_HdStruct.Bd.Count - 1
                 ' Lines with KousinSiji = Del are skipped entirely; they add nothing to the flag,
-                ' the total or the count. Lines with DelChk set still clear chkflg, because the
+                ' the total or the count. Lines with DelChk set still clear syukkaAllFl, because the
                 ' shipping check comes before any DelChk test.
                 If Not PI_HdStruct.Bd(i).KousinSiji = enmKouSiji.Del Then
                     '出荷フラグのチェック
                     If Not PI_HdStruct.Bd(i).SYUKKA_FL = FKDef.genmSyukkaFl.All Then
                         '一つでも未出荷行あったら、全出荷ではない
-                        chkflg = False
+                        syukkaAllFl = False
                     End If
                     ' Each kept line adds its own ZEIOFF and IKKATUZEI plus those of its
                     ' KihonLine. Example: 1000 + 80 + 500 + 40 adds 1620 to TOTAL_KIN.
@@ -493,7 +493,7 @@ Partial Public Class CLS_D06_Jyu
                 End If
             Next
             'END 20170324
-            sb.AppendLine(" " & If(chkflg, 1, 0) & ", ")
+            sb.AppendLine(" " & If(syukkaAllFl, 1, 0) & ", ")
             '************************************
             '全請求金額、ボディ行数取得
             '************************************
@@ -621,18 +621,18 @@ Partial Public Class CLS_D06_Jyu
             '　　ボディに伝票区分残がないか
             '　　　OR　残の行の出荷フラグに未出荷のものがないか
             '　→上記フラグのチェックが一つでもある場合、全出荷ではない
-            Dim chkflg As Boolean = True
+            Dim syukkaAllFl As Boolean = True
             Dim lineCnt As Integer = 0
             'START 2017.04.07 消費税課税のデータ作成を追加
             Dim totalKin As Decimal = 0D
             For i = 0 To PI_HdStruct.Bd.Count - 1
-                ' Unlike the insert, lines with DelChk set do not clear chkflg here, because the
+                ' Unlike the insert, lines with DelChk set do not clear syukkaAllFl here, because the
                 ' shipping test also requires Not DelChk.
                 If Not PI_HdStruct.Bd(i).KousinSiji = enmKouSiji.Del Then
                     '出荷フラグのチェック
                     If Not PI_HdStruct.Bd(i).SYUKKA_FL = FKDef.genmSyukkaFl.All And Not PI_HdStruct.Bd(i).DelChk Then
                         '一つでも未出荷行あったら、全出荷ではない
-                        chkflg = False
+                        syukkaAllFl = False
                     End If
                     ' Same total as the insert: line plus KihonLine ZEIOFF and IKKATUZEI, for
                     ' lines without DelChk.
@@ -658,7 +658,7 @@ Partial Public Class CLS_D06_Jyu
                 End If
             Next
             'END 20170322
-            sb.AppendLine(" SYUKKA_ALL_FL = " & If(chkflg, 1, 0) & ", ")
+            sb.AppendLine(" SYUKKA_ALL_FL = " & If(syukkaAllFl, 1, 0) & ", ")
             '************************************
             '全請求金額、ボディ行数取得
             sb.AppendLine(" TOTAL_KIN = " & totalKin & ", ")
