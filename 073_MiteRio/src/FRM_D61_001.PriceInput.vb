@@ -13,7 +13,7 @@ Partial Public Class FRM_D61_001
         ' after an early Exit Sub, is shown once by the Finally block.
         Dim wErrMsg As String = ""
 
-        Dim wKariDspUpdate As Boolean = False
+        Dim wCellChanged As Boolean = False
 
         Dim wKbn As String
         Dim wMasterKbn As String
@@ -152,7 +152,7 @@ Partial Public Class FRM_D61_001
                             SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, wKeisangoTanka, False)
                         End With
                         With .Fld(29)
-                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, wSeikyuGaku, wKariDspUpdate)
+                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, wSeikyuGaku, wCellChanged)
                         End With
 
                     Case enmSpdOneMeisaiKbn.ZaiLine
@@ -192,7 +192,7 @@ Partial Public Class FRM_D61_001
                             SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, wKeisangoTanka, False)
                         End With
                         With .Fld(17)
-                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, wKinGaku, wKariDspUpdate)
+                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, wKinGaku, wCellChanged)
                         End With
 
                     Case enmSpdOneMeisaiKbn.NyuLine
@@ -232,7 +232,7 @@ Partial Public Class FRM_D61_001
                             SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, wKeisangoTanka, False)
                         End With
                         With .Fld(41)
-                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, wHacyuGaku, wKariDspUpdate)
+                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, wHacyuGaku, wCellChanged)
                         End With
 
                 End Select
@@ -266,7 +266,7 @@ Partial Public Class FRM_D61_001
         ' price by costing method; it reuses the calculated price already stored on the row.
         Dim wErrMsg As String = ""
 
-        Dim wKariDspUpdate As Boolean = False
+        Dim wCellChanged As Boolean = False
 
         Dim wKbn As String
         Dim wMasterKbn As String
@@ -340,7 +340,7 @@ Partial Public Class FRM_D61_001
                         Call AutoCalc_Kin(wKbn, wSeikyuSuryou, wSeikyuTanka, wSeikyu, wSeikyuGaku)
 
                         With .Fld(29)
-                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, wSeikyuGaku, wKariDspUpdate)
+                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, wSeikyuGaku, wCellChanged)
                         End With
 
                     Case enmSpdOneMeisaiKbn.ZaiLine
@@ -348,7 +348,7 @@ Partial Public Class FRM_D61_001
                         Call AutoCalc_Kin(wMasterKbn, wSuryou, wTanka, wZaiko, wKinGaku)
 
                         With .Fld(17)
-                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, wKinGaku, wKariDspUpdate)
+                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, wKinGaku, wCellChanged)
                         End With
 
                     Case enmSpdOneMeisaiKbn.NyuLine
@@ -356,7 +356,7 @@ Partial Public Class FRM_D61_001
                         Call AutoCalc_Kin(wTankaKbn, wHacyuSuryou, wHacyuTanka, wHacChu, wHacyuGaku)
 
                         With .Fld(41)
-                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, wHacyuGaku, wKariDspUpdate)
+                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, wHacyuGaku, wCellChanged)
                         End With
 
                     ' If the line kind is none of the three, all three amounts on the row are
@@ -366,19 +366,19 @@ Partial Public Class FRM_D61_001
                         Call AutoCalc_Kin(wKbn, wSeikyuSuryou, wSeikyuTanka, wSeikyu, wSeikyuGaku)
 
                         With .Fld(29)
-                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, wSeikyuGaku, wKariDspUpdate)
+                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, wSeikyuGaku, wCellChanged)
                         End With
                         ' 材料明細の場合
                         Call AutoCalc_Kin(wMasterKbn, wSuryou, wTanka, wZaiko, wKinGaku)
 
                         With .Fld(17)
-                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, wKinGaku, wKariDspUpdate)
+                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, wKinGaku, wCellChanged)
                         End With
                         ' 入庫明細の場合
                         Call AutoCalc_Kin(wTankaKbn, wHacyuSuryou, wHacyuTanka, wHacChu, wHacyuGaku)
 
                         With .Fld(41)
-                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, wHacyuGaku, wKariDspUpdate)
+                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, wHacyuGaku, wCellChanged)
                         End With
 
                 End Select
