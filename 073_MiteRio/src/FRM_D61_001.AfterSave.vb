@@ -171,7 +171,7 @@ Partial Public Class FRM_D61_001
 
 
     Private Sub bgwKick_WithWait_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bgwKick.DoWork
-        Dim PO_ErrMsg As String = ""
+        Dim wErrMsg As String = ""
         Dim ExeCmdLine As String
 
         Try
@@ -204,7 +204,7 @@ Partial Public Class FRM_D61_001
                             Case enmDoujiHtuType.Delete
                                 ExeCmdLine = ExeCmdLine & " 生産同時発注削除 " & .HDATA_NO
                             Case Else
-                                PO_ErrMsg = "同時発注処理の処理タイプの指定が不正です。"
+                                wErrMsg = "同時発注処理の処理タイプの指定が不正です。"
                                 ' Exit Sub still runs the Finally, so the message reaches
                                 ' m_BgKick.ErrMsg. IsEntryOk stays True, so the lock is released
                                 ' afterwards.
@@ -224,13 +224,13 @@ Partial Public Class FRM_D61_001
             End With
         Catch ex As Exception
             Dim sf As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
-            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod().ReflectedType.ToString & vbCrLf & sf.GetMethod().Name
+            wErrMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod().ReflectedType.ToString & vbCrLf & sf.GetMethod().Name
         Finally
-            If PO_ErrMsg = "" Then
+            If wErrMsg = "" Then
             ElseIf m_BgKick.ErrMsg = "" Then
-                m_BgKick.ErrMsg = PO_ErrMsg
+                m_BgKick.ErrMsg = wErrMsg
             Else
-                m_BgKick.ErrMsg += vbCrLf & vbCrLf & PO_ErrMsg
+                m_BgKick.ErrMsg += vbCrLf & vbCrLf & wErrMsg
             End If
         End Try
     End Sub
@@ -249,7 +249,7 @@ Partial Public Class FRM_D61_001
 
     '同時発注処理用イベント処理（発注処理）
     Private Sub FRM_D61_001_AfterBgwKick(ByRef sender As Object) Handles Me.AfterBgwKick
-        Dim PO_ErrMsg As String = ""
+        Dim wErrMsg As String = ""
         Dim bCtlAble As Boolean = False
 
         Try
@@ -265,7 +265,7 @@ Partial Public Class FRM_D61_001
                     m_BgKick.IsEntryOk = False
 
                     ' 排他解除
-                    FK01_FncClear_PGID(m_BgKick.TargetPgId, PO_ErrMsg)
+                    FK01_FncClear_PGID(m_BgKick.TargetPgId, wErrMsg)
 
                     ' For order entry this leaves before the message merge below. Exit Sub still
                     ' runs the Finally, which merges the lock-release message once and calls
@@ -274,13 +274,13 @@ Partial Public Class FRM_D61_001
                         ' 発注入力の場合は後続処理をしない
                         Exit Sub
                     End If
-                    If PO_ErrMsg = "" Then
+                    If wErrMsg = "" Then
                     ElseIf m_BgKick.ErrMsg = "" Then
-                        m_BgKick.ErrMsg = PO_ErrMsg
+                        m_BgKick.ErrMsg = wErrMsg
                     Else
-                        m_BgKick.ErrMsg += vbCrLf & vbCrLf & PO_ErrMsg
+                        m_BgKick.ErrMsg += vbCrLf & vbCrLf & wErrMsg
                     End If
-                    PO_ErrMsg = ""
+                    wErrMsg = ""
                 Else
                     ' プロセス起動に成功し入力が完了していない場合とプロセス終了後の場合
                     ' その場合は、本体側の処理で排他を解除するのでここでは何もしない
@@ -288,13 +288,13 @@ Partial Public Class FRM_D61_001
             End If
         Catch ex As Exception
             Dim sf As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
-            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod().ReflectedType.ToString & vbCrLf & sf.GetMethod().Name
+            wErrMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod().ReflectedType.ToString & vbCrLf & sf.GetMethod().Name
         Finally
-            If PO_ErrMsg = "" Then
+            If wErrMsg = "" Then
             ElseIf m_BgKick.ErrMsg = "" Then
-                m_BgKick.ErrMsg = PO_ErrMsg
+                m_BgKick.ErrMsg = wErrMsg
             Else
-                m_BgKick.ErrMsg += vbCrLf & vbCrLf & PO_ErrMsg
+                m_BgKick.ErrMsg += vbCrLf & vbCrLf & wErrMsg
             End If
 
             If bCtlAble = False Then
