@@ -349,10 +349,10 @@ Partial Public Class FRM_D61_001
                         If m_MeisaiInput_LotNo.LOT_RENBAN <> 0 Then
                             ' A lot that already has a serial is searched with its own stored
                             ' sizes; otherwise the row's material sizes read earlier are used. Any
-                            ' message GetLotRrenban puts in WW_Msg is shown by the Finally block.
-                            WW_CNT = GetLotRrenban(WW_SpdDan, WW_TextStr, m_MeisaiInput_LotNo.SUNPOU_1, m_MeisaiInput_LotNo.SUNPOU_2, m_MeisaiInput_LotNo.SUNPOU_3, m_MeisaiInput_LotNo.SUNPOU_4, m_MeisaiInput_LotNo, WW_Msg)
+                            ' message GetLotRenban puts in WW_Msg is shown by the Finally block.
+                            WW_CNT = GetLotRenban(WW_SpdDan, WW_TextStr, m_MeisaiInput_LotNo.SUNPOU_1, m_MeisaiInput_LotNo.SUNPOU_2, m_MeisaiInput_LotNo.SUNPOU_3, m_MeisaiInput_LotNo.SUNPOU_4, m_MeisaiInput_LotNo, WW_Msg)
                         Else
-                            WW_CNT = GetLotRrenban(WW_SpdDan, WW_TextStr, WW_S_SIZ1, WW_S_SIZ2, WW_S_SIZ3, WW_S_SIZ4, m_MeisaiInput_LotNo, WW_Msg)
+                            WW_CNT = GetLotRenban(WW_SpdDan, WW_TextStr, WW_S_SIZ1, WW_S_SIZ2, WW_S_SIZ3, WW_S_SIZ4, m_MeisaiInput_LotNo, WW_Msg)
                         End If
 
                         ' A return of 0 means the lot was found and m_MeisaiInput_LotNo now holds

@@ -33,7 +33,7 @@ Partial Public Class FRM_D61_001
     ''' lot is set, 15 when the query result is Inv, and 100 when no choice was taken. Other
     ''' failures return -255 and set PO_ErrMsg.
     ''' </summary>
-    Private Function GetLotRrenban(ByVal PI_FirstRow As Integer,
+    Private Function GetLotRenban(ByVal PI_FirstRow As Integer,
                                    ByVal PI_LOT_NO As String,
                                    ByVal PI_SUNPOU_1 As Decimal,
                                    ByVal PI_SUNPOU_2 As Decimal,
