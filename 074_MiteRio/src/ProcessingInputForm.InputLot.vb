@@ -19,7 +19,7 @@ Partial Public Class ProcessingInputForm
     Private Sub SpdInput_On_LotNo(ByVal PI_FirstRow As Integer, ByRef PO_bIsUpdCell As Boolean)
 
         ' This stays empty unless something sets it. Only a non-empty value raises the message box
-        ' in Finally. It is also passed to GetLotRrenban.
+        ' in Finally. It is also passed to GetLotRenban.
         Dim sMSGCBT As String = ""
 
         Try
@@ -62,7 +62,7 @@ Partial Public Class ProcessingInputForm
                 ' and only RefreshScrapJur_Genka below runs.
                 If CStr(m_MeisaiInput_LotNo.LOT_RENBAN) <> LotRenBan_Inp Then
                     'データを取得
-                    Select Case GetLotRrenban(PI_FirstRow, False, LotNo_Inp, m_MeisaiInput_LotNo, sMSGCBT)
+                    Select Case GetLotRenban(PI_FirstRow, False, LotNo_Inp, m_MeisaiInput_LotNo, sMSGCBT)
                         Case 0 '	正常終了
                             ' The search result is left in the shared FK02.gusrFK02_Hin. It
                             ' is copied into m_MeisaiInput_Hin right after a 0 result, before any

@@ -318,7 +318,7 @@ Partial Public Class ProcessingInputForm
 
                         m_MeisaiInput_LotNo.LOT_RENBAN = _currentStockLine.LOT_RENBAN
 
-                        intRtn = GetLotRrenban(PI_ZaiLstIndex, True, .LOT_NO, m_MeisaiInput_LotNo, strMessage)
+                        intRtn = GetLotRenban(PI_ZaiLstIndex, True, .LOT_NO, m_MeisaiInput_LotNo, strMessage)
 
                     Else
                         ' A nonzero LOT_RENBAN means the lot was already resolved. No lookup is

@@ -31,7 +31,7 @@ Partial Public Class ProcessingInputForm
                         m_MeisaiInput_LotNo.Initialize()
                         _currentStockLine = m_ZaiInfoLst.Item(ctl.Tag)
                         'LOT№から連番を取得する
-                        lngRtn = GetLotRrenban(ctl.Tag, True, ctl.Text, m_MeisaiInput_LotNo, strMsg)
+                        lngRtn = GetLotRenban(ctl.Tag, True, ctl.Text, m_MeisaiInput_LotNo, strMsg)
                         If lngRtn <> 0 Then
                             ' Return code 100 opens the stock picker. Any other non-zero code
                             ' rejects the entry outright.

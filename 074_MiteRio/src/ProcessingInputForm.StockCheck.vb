@@ -338,7 +338,7 @@ Partial Public Class ProcessingInputForm
     ''' <param name="PO_ErrMsg">エラーメッセージ</param>
     ''' <returns>0:正常、15:NODATA、100:該当行複数あり、-255:読み込み失敗</returns>
     ''' <remarks>LOT番号から、必要なLOT情報を検索するメソッド</remarks>
-    Private Function GetLotRrenban(ByVal PI_FirstRow As Integer, ByVal PI_ZaiInput As Boolean, ByVal PI_LOT_NO As String, ByRef PO_LotInfo As FK13Lot.gtypFK13SelLot, _
+    Private Function GetLotRenban(ByVal PI_FirstRow As Integer, ByVal PI_ZaiInput As Boolean, ByVal PI_LOT_NO As String, ByRef PO_LotInfo As FK13Lot.gtypFK13SelLot, _
                                    ByRef PO_ErrMsg As String) As Integer
 
         Dim intRtn As Integer = -255
