@@ -245,7 +245,7 @@ Exit_Function:
 
         Try
             PO_ErrMsg = ""
-            Dim KonSimeYmd As String = "" '仕入締日
+            Dim KonSimeYmd As String = "" '今回請求締日
 
             ' For this customer closing type, the method returns success without filling or
             ' initialising PO_UriBd.

@@ -43,7 +43,7 @@ Partial Public Class FRM_D53_001
             ' strKikanFrom is the basis for SIME_YMD below. A failure here leaves the result at
             ' -255.
             If Me.CalcKonSimeYmd(PI_HenkYmd, strKikanFrom, PO_ErrMsg) <> 0 Then
-            '期間FROM算出関数
+            '今回請求締日算出関数
                 Exit Try
 
             End If
@@ -275,14 +275,14 @@ Partial Public Class FRM_D53_001
             End If
 
             ' For per-transaction billing the closing date is derived from the slip date itself.
-            ' Otherwise the period start from CalcKonSimeYmd is stored as is, without the
+            ' Otherwise the closing date from CalcKonSimeYmd is stored as is, without the
             ' Com06_DDto99 step used for the credit header.
             If g_Toksk.SIME_TYPE = FKDef.genmSimeType.Tudo Then
                 PO_UriHd.SIME_YMD = Com06.Com06_DDto99(PO_UriHd.DEN_YMD)
             Else
                 Dim strSimeKikan As String = ""
                 If Me.CalcKonSimeYmd(PO_UriHd.DEN_YMD, strSimeKikan, PO_ErrMsg) <> 0 Then
-                    '期間FROM算出関数
+                    '今回請求締日算出関数
                     Exit Try
                 End If
                 PO_UriHd.SIME_YMD = strSimeKikan
@@ -603,7 +603,7 @@ Partial Public Class FRM_D53_001
             Else
                 Dim strSimeKikan As String = ""
                 If Me.CalcKonSimeYmd(PI_DataHd.URI_YMD, strSimeKikan, PO_ErrMsg) <> 0 Then
-                    '期間FROM算出関数
+                    '今回請求締日算出関数
                     Exit Try
                 End If
                 PO_UriHd.SIME_YMD = strSimeKikan
