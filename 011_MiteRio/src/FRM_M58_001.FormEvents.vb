@@ -118,7 +118,7 @@ Partial Public Class FRM_M58_001
         End Try
     End Sub
 
-    Private Sub FRM_M32_001_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub FRM_M58_001_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         ' Confirmation is asked only while btnF5 is enabled. Otherwise the form closes at once.
         If btnF5.Enabled Then
             Dim mesRet = MessageBox.Show("終了してよろしいですか？", "エキストラ単価登録", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
