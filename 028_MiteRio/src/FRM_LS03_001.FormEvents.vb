@@ -198,7 +198,7 @@ Partial Public Class FRM_LS03_001
     ''' </summary>
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
-    Private Sub FRM_M32_001_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub FRM_LS03_001_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Dim strMsg As String = ""
         Try
             ' Errors while releasing the dataset are swallowed, so the settings below are still
