@@ -157,8 +157,8 @@ Partial Public Class CutDetailReportForm
     End Sub
 #End Region
 
-#Region " FRM_LZ63_001_Load : フォーム Load ｲﾍﾞﾝﾄ処理 "
-    Private Sub FRM_LZ63_001_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+#Region " CutDetailReportForm_Load : フォーム Load ｲﾍﾞﾝﾄ処理 "
+    Private Sub CutDetailReportForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Dim strErrMsg As String = ""
 
@@ -191,8 +191,8 @@ Partial Public Class CutDetailReportForm
     End Sub
 #End Region
 
-#Region " FRM_M32_001_FormClosing : フォーム FormClosing ｲﾍﾞﾝﾄ処理 "
-    Private Sub FRM_M32_001_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+#Region " CutDetailReportForm_FormClosing : フォーム FormClosing ｲﾍﾞﾝﾄ処理 "
+    Private Sub CutDetailReportForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
 
         Dim strErrMsg As String = ""
 
@@ -223,8 +223,8 @@ Partial Public Class CutDetailReportForm
     End Sub
 #End Region
 
-#Region "FRM_LZ63_001_KeyDown : キー操作"
-    Private Sub FRM_LZ63_001_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+#Region "CutDetailReportForm_KeyDown : キー操作"
+    Private Sub CutDetailReportForm_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         ' Leaves keys alone while a dropdown is open, so F1 goes to the list.
         If CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) Then Exit Sub
 
