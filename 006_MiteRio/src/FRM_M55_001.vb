@@ -176,7 +176,7 @@ Public Class FRM_M55_001
     ''' <summary>
     '''   画面クローズ時のチェック
     ''' </summary>
-    Private Sub FRM_M32_001_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub FRM_M55_001_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' btnF5 is enabled only in Kakutei mode with update rights, so the question is asked only
         ' when edits could be lost. On No, the overlay editor is put back.
         If btnF5.Enabled Then
