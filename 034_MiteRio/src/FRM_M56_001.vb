@@ -183,7 +183,7 @@ Public Class FRM_M56_001
 
     End Sub
 
-    Private Sub FRM_M32_001_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub FRM_M56_001_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         Dim rslt As DialogResult
 
         ' F5 is usable only in Kakutei mode with the update right, so the confirmation appears
