@@ -206,7 +206,7 @@ namespace MiteRio
             bgwKousin.DoWork += bgwKousin_DoWork;
             bgwKousin.ProgressChanged += bgwKousin_ProgressChanged;
             bgwKousin.RunWorkerCompleted += bgwKousin_RunWorkerCompleted;
-            AfterBgwKousin += FRM_D06_001_AfterBgwKousin;
+            AfterBgwKousin += FRM_D71_001_AfterBgwKousin;
             mnuRowIns.Click += mnuRowIns_Click;
             mnuRowUp.Click += mnuRowUp_Click;
             mnuRowDown.Click += mnuRowDown_Click;

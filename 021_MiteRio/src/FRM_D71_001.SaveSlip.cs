@@ -826,7 +826,7 @@ namespace MiteRio
 		/// Runs after the worker has finished. Any follow-up steps happen only when the save
 		/// returned Ok; on failure just the message default is set.
 		/// </summary>
-		private void FRM_D06_001_AfterBgwKousin(ref object sender)
+		private void FRM_D71_001_AfterBgwKousin(ref object sender)
 		{
 			string lAleMsg = "";
 			var f11AfterBgwKousinFall = false;
