@@ -320,7 +320,7 @@ Partial Public Class FRM_LZ21_001
         Call Com02_JudgeVBReportError(XlsxReport1, e)
     End Sub
 
-    Private Sub txtHinCdFrFr_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtHinCdFr.Validated
+    Private Sub txtHinCdFr_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtHinCdFr.Validated
 
         ' Codes compare as text, so the order holds only for codes of equal length ("9" sorts
         ' after "10"). An empty To is below any non-empty From and is filled with it.
@@ -331,7 +331,7 @@ Partial Public Class FRM_LZ21_001
 
     End Sub
 
-    Private Sub txtKousyucdFrFr_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtKousyuCdFr.Validated
+    Private Sub txtKousyuCdFr_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtKousyuCdFr.Validated
 
         If txtKousyuCdTo.Text < txtKousyuCdFr.Text Then
             txtKousyuCdTo.Text = txtKousyuCdFr.Text
@@ -340,7 +340,7 @@ Partial Public Class FRM_LZ21_001
 
     End Sub
 
-    Private Sub txtKeijoucdFrFr_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtKeijouCdFr.Validated
+    Private Sub txtKeijouCdFr_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtKeijouCdFr.Validated
 
         If txtKeijouCdTo.Text < txtKeijouCdFr.Text Then
             txtKeijouCdTo.Text = txtKeijouCdFr.Text
