@@ -167,7 +167,7 @@ Partial Public Class FRM_DL18_001
 
     Protected Overrides Sub SubF10Syori()   '発行
         Dim msError As String = ""         'エラーメッセージ
-        ' Index 0 is the original and index 1 is the copy. CheckZenkaiPritner fills in the printer
+        ' Index 0 is the original and index 1 is the copy. CheckZenkaiPrinter fills in the printer
         ' names, and an empty name skips that document.
         Dim prtnm() As String = {"", ""}
         Dim docNames() As String = {C_XLS_SHEET_NM_SEI, "請求書 控"}
@@ -189,7 +189,7 @@ Partial Public Class FRM_DL18_001
             End If
 
             'プリンタ選択
-            If CheckZenkaiPritner(prtnm, msError) < 0 Then
+            If CheckZenkaiPrinter(prtnm, msError) < 0 Then
                 Exit Sub
             End If
 

@@ -445,7 +445,7 @@ RoopNext:
     ''' the array needs at least two elements. A target switched off in the ini keeps "". Returns
     ''' -255 when no printer is found and preview is off.
     ''' </summary>
-    Private Function CheckZenkaiPritner(ByRef PO_PrinterNm As String(), ByRef PO_ErrMsg As String) As Integer
+    Private Function CheckZenkaiPrinter(ByRef PO_PrinterNm As String(), ByRef PO_ErrMsg As String) As Integer
         Dim WW_ProcSts As Integer = -255
         Dim WW_CheckOn As String = ""
 

@@ -1101,7 +1101,7 @@ m_8:
         Dim strErrMsg As String = ""
         Dim strPrinterNm() As String = New String() {"", ""}
         ' Index 0 is the file copy and index 1 the customer copy. Each pairs with the printer name
-        ' at the same index from CheckZenkaiPritner.
+        ' at the same index from CheckZenkaiPrinter.
         Dim strDocNm() As String = New String() {"見積書 控", C_XLS_SHEET_NM_COMMON}
 
         Try
@@ -1124,7 +1124,7 @@ m_8:
 
 
             '出力プリンタチェック。「前回出力プリンタ」の場合には存在チェック等済みの実プリンタ名にプリンタ名を置き換える。
-            If CheckZenkaiPritner(strPrinterNm, strErrMsg) < 0 Then
+            If CheckZenkaiPrinter(strPrinterNm, strErrMsg) < 0 Then
                 Exit Sub
             End If
             ' Both names are empty when both print switches are off. A copy's name is also empty
@@ -1235,8 +1235,8 @@ m_8:
     ''' Fills PO_PrinterNm with a usable printer for each copy, or an empty string when that copy is
     ''' off. Index 0 is the file copy, index 1 the customer copy.
     ''' </summary>
-    Private Function CheckZenkaiPritner(ByRef PO_PrinterNm() As String, ByRef PO_ErrMsg As String) As Integer
-        CheckZenkaiPritner = C_ERR_UNKNOWN
+    Private Function CheckZenkaiPrinter(ByRef PO_PrinterNm() As String, ByRef PO_ErrMsg As String) As Integer
+        CheckZenkaiPrinter = C_ERR_UNKNOWN
         Dim sVal As String = ""
 
         Try
@@ -1279,7 +1279,7 @@ m_8:
 
             Next
 
-            CheckZenkaiPritner = 0
+            CheckZenkaiPrinter = 0
         Catch ex As Exception
             Dim stTrace As New StackTrace(0)
             PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & stTrace.GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & stTrace.GetFrame(0).GetMethod.Name

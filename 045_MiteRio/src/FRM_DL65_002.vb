@@ -2,7 +2,7 @@
 ''' 加工依頼書 詳細設定. Shows m_Joken's further search conditions, the print settings shared through
 ''' the 運用 master (decimal print modes) and the printer for 加工依頼書, and on OK stores them: the
 ''' conditions into m_Joken, the printer into the INI section of FRM_DL65_001 (key
-''' m_iniKeyPrinterNm(0), read there by CheckZenkaiPritner), the shared settings by WriteUnyo_Kyoyu.
+''' m_iniKeyPrinterNm(0), read there by CheckZenkaiPrinter), the shared settings by WriteUnyo_Kyoyu.
 ''' </summary>
 Public Class FRM_DL65_002
 

@@ -840,7 +840,7 @@ Public Class ProcessOrderForm
 
             '② プリンタの設定チェック
             '印刷するプリンタが無いなら中止する。
-            If CheckZenkaiPritner(strPrinterNm, strKey) < 0 Then
+            If CheckZenkaiPrinter(strPrinterNm, strKey) < 0 Then
                 Exit Try
             End If
             '依頼書のみの印刷チェック
@@ -879,7 +879,7 @@ Public Class ProcessOrderForm
 
 
             ' strPrinterNm and docsName hold one entry each, matching the 0 To 0 loops here and in
-            ' CheckZenkaiPritner. All of them must grow together.
+            ' CheckZenkaiPrinter. All of them must grow together.
             For iCnt = 0 To 0
                 Dim tyohyouNm As String = m_Tyohyou
                 If tyohyouNm <> C_XLS_SHEET_NM_IRAI OrElse iCnt = 0 Then
@@ -967,7 +967,7 @@ Public Class ProcessOrderForm
     ''' Reads the printer set for each document from the INI under m_iniKeyPrinterNm(i). Returns 0
     ''' with the names in PO_PrinterNm, or -255.
     ''' </summary>
-    Private Function CheckZenkaiPritner(ByRef PO_PrinterNm() As String, ByRef PO_ErrMsg As String) As Integer
+    Private Function CheckZenkaiPrinter(ByRef PO_PrinterNm() As String, ByRef PO_ErrMsg As String) As Integer
 
         Dim rtn As Integer = -255 '戻り値
 
