@@ -63,7 +63,7 @@ Partial Public Class CutHistoryForm
 
     End Sub
 
-    Private Sub FRM_DR63_001_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub CutHistoryForm_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
 
         '   変数定義
         Dim strErrMsg As String = ""
@@ -163,7 +163,7 @@ Partial Public Class CutHistoryForm
     ''' The disabled state doubles as the busy indicator. Disabling shows the wait cursor and
     ''' progress animation, and enabling removes them.
     ''' </summary>
-    Private Sub FRM_DR63_001_EnabledChanged(sender As Object, e As System.EventArgs) Handles MyBase.EnabledChanged
+    Private Sub CutHistoryForm_EnabledChanged(sender As Object, e As System.EventArgs) Handles MyBase.EnabledChanged
 
         If (Me.Enabled) Then
             Me.Cursor = Cursors.Default
@@ -179,7 +179,7 @@ Partial Public Class CutHistoryForm
     ''' Ctrl+Up, Left, Right and Down map to the first, previous, next and last buttons. They act
     ''' only while the button is enabled, and focus moves to the button before the move runs.
     ''' </summary>
-    Private Sub FRM_DR63_001_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub CutHistoryForm_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         Select Case e.KeyCode
             Case Keys.Up
                 If e.Control And btnMoveFirst.Enabled Then
@@ -208,7 +208,7 @@ Partial Public Class CutHistoryForm
         End Select
     End Sub
 
-    Private Sub FRM_DR63_001_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub CutHistoryForm_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
         Try
 
