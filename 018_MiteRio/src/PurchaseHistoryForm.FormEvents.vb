@@ -9,7 +9,7 @@ Partial Public Class PurchaseHistoryForm
     '------------------------------------------------------------------------------------------------------------
     '　機能｜フォームロード
     '------------------------------------------------------------------------------------------------------------
-    Private Sub FRM_DR65_001_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub PurchaseHistoryForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         'お約束-------------------------------------------
         Dim strErrMsg As String = ""    'エラーメッセージを格納
@@ -159,7 +159,7 @@ Partial Public Class PurchaseHistoryForm
     '--------------------------------------------------------------------
     '　機能｜フォームの Enabled プロパティが変わったときのイベント
     '--------------------------------------------------------------------
-    Private Sub FRM_DR65_001_EnabledChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.EnabledChanged
+    Private Sub PurchaseHistoryForm_EnabledChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.EnabledChanged
         ' Disabling the form during long work switches on the wait cursor and the progress
         ' animation. Enabling it again turns both off.
         If Me.Enabled = True Then
@@ -180,7 +180,7 @@ Partial Public Class PurchaseHistoryForm
     '--------------------------------------------------------------------
     '　機能｜フォームのキー押下処理
     '--------------------------------------------------------------------
-    Private Sub FRM_DR65_001_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub PurchaseHistoryForm_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
 
         Select Case e.KeyCode
             Case Keys.Up
@@ -222,7 +222,7 @@ Partial Public Class PurchaseHistoryForm
     '--------------------------------------------------------------------
     '　機能｜フォームクロージング
     '--------------------------------------------------------------------
-    Private Sub FRM_DR65_001_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub PurchaseHistoryForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Try
             ' An exception at any step skips the remaining saves without a message, and closing
             ' still goes ahead.
