@@ -198,7 +198,7 @@ LABEL_MyInitialize_EXIT:
     End Function
 #End Region
 
-#Region "FRM_FK03_CUT_Load ロード処理"
+#Region "CutSlipSearchForm_Load ロード処理"
     '-------------------------------------------------------------------------------
     '   ロード処理
     '
@@ -208,7 +208,7 @@ LABEL_MyInitialize_EXIT:
     ' <返 値>  なし
     ' <備 考>  None
     '-------------------------------------------------------------------------------
-    Private Sub FRM_FK03_CUT_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub CutSlipSearchForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim l_sErrMsg As String = ""
         Dim l_sBuf As String = ""
 
@@ -282,7 +282,7 @@ LABEL_MyInitialize_EXIT:
     End Sub
 #End Region
 
-#Region "FRM_FK03_CUT_EnabledChanged フォーム Enabled 処理"
+#Region "CutSlipSearchForm_EnabledChanged フォーム Enabled 処理"
     '-------------------------------------------------------------------------------
     '   フォーム Enabled 処理
     '
@@ -292,7 +292,7 @@ LABEL_MyInitialize_EXIT:
     ' <返 値>  なし
     ' <備 考>  None
     '-------------------------------------------------------------------------------
-    Private Sub FRM_FK03_CUT_EnabledChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.EnabledChanged
+    Private Sub CutSlipSearchForm_EnabledChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.EnabledChanged
         ' Disabling the form while work runs shows the wait cursor and the progress animation.
         ' Re-enabling it stops both, so every disable needs a matching enable.
         If Me.Enabled Then
@@ -307,13 +307,13 @@ LABEL_MyInitialize_EXIT:
     End Sub
 #End Region
 
-#Region "FRM_FK03_CUT_KeyDown キー押下処理"
+#Region "CutSlipSearchForm_KeyDown キー押下処理"
 
     ''' <summary>
     ''' Each shortcut acts only while its button is enabled, so keys follow the same rules as the
     ''' buttons. Focus moves to the button first, as if it had been clicked.
     ''' </summary>
-    Private Sub FRM_FK03_CUT_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub CutSlipSearchForm_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         'KeyPreview = True にしてます
 
         Select Case e.KeyCode
@@ -368,7 +368,7 @@ LABEL_MyInitialize_EXIT:
     End Sub
 #End Region
 
-#Region "FRM_FK03_CUT_FormClosing フォーム消去処理(クローズではない)"
+#Region "CutSlipSearchForm_FormClosing フォーム消去処理(クローズではない)"
     '-------------------------------------------------------------------------------
     '   フォーム消去処理
     '
@@ -378,7 +378,7 @@ LABEL_MyInitialize_EXIT:
     ' <返 値>  なし
     ' <備 考>  None
     '-------------------------------------------------------------------------------
-    Private Sub FRM_FK03_CUT_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub CutSlipSearchForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Dim l_oSheet As SheetView
 
         Select Case e.CloseReason
@@ -417,7 +417,7 @@ LABEL_MyInitialize_EXIT:
     End Sub
 #End Region
 
-#Region "FRM_FK03_CUT_Disposed フォーム破棄処理"
+#Region "CutSlipSearchForm_Disposed フォーム破棄処理"
     '-------------------------------------------------------------------------------
     '   フォーム破棄処理
     '
@@ -427,7 +427,7 @@ LABEL_MyInitialize_EXIT:
     ' <返 値>  なし
     ' <備 考>  None
     '-------------------------------------------------------------------------------
-    Private Sub FRM_FK03_CUT_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+    Private Sub CutSlipSearchForm_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
 
         Try
             If m_ds IsNot Nothing Then
