@@ -328,7 +328,7 @@ Partial Public Class FRM_LU51_001
         Com02.Com02_JudgeVBReportError(Me.XlsxReport1, e)
     End Sub
 
-    Private Sub txtNoukiYmdFr_Validated(sender As Object, e As EventArgs) Handles txtJyuYmdFr.Validated
+    Private Sub txtJyuYmdFr_Validated(sender As Object, e As EventArgs) Handles txtJyuYmdFr.Validated
         With Me.txtJyuYmdFr
             With Me.txtJyuYmdTo
                 ' Dates are compared as trimmed text, so the order follows the characters of the
