@@ -475,7 +475,7 @@ Prc_Exit:
 
 #Region "帳票固有イベント"
 
-    Private Sub txtHinCdFrFr_Validated(sender As Object, e As System.EventArgs) Handles txtHinCdFr.Validated
+    Private Sub txtHinCdFr_Validated(sender As Object, e As System.EventArgs) Handles txtHinCdFr.Validated
         ' This is a string comparison, not numeric, so "9" sorts after "10". An empty To is below
         ' any From and gets filled with From.
         If Me.txtHinCdTo.Text < Me.txtHinCdFr.Text Then
@@ -484,14 +484,14 @@ Prc_Exit:
         End If
     End Sub
 
-    Private Sub txtKousyucdFrFr_Validated(sender As Object, e As System.EventArgs) Handles txtKousyuCdFr.Validated
+    Private Sub txtKousyuCdFr_Validated(sender As Object, e As System.EventArgs) Handles txtKousyuCdFr.Validated
         If Me.txtKousyuCdTo.Text < Me.txtKousyuCdFr.Text Then
             Me.txtKousyuCdTo.Text = Me.txtKousyuCdFr.Text
             Me.lblHinRmTo.Text = Me.lblHinRmFr.Text
         End If
     End Sub
 
-    Private Sub txtKeijoucdFrFr_Validated(sender As Object, e As System.EventArgs) Handles txtKeijouCdFr.Validated
+    Private Sub txtKeijouCdFr_Validated(sender As Object, e As System.EventArgs) Handles txtKeijouCdFr.Validated
         If Me.txtKeijouCdTo.Text < Me.txtKeijouCdFr.Text Then
             Me.txtKeijouCdTo.Text = Me.txtKeijouCdFr.Text
             Me.lblHinRmTo.Text = Me.lblHinRmFr.Text
