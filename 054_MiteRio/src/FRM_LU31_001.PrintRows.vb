@@ -506,7 +506,7 @@ Partial Public Class FRM_LU31_001
     ''' Unchecking clears the customer codes and their names and locks both boxes, so no stale range
     ''' remains. The txtSeqsk boxes stay enabled either way.
     ''' </summary>
-    Private Sub chkToksk_Out_SelectedKikanChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkToksk_Out.CheckedChanged
+    Private Sub chkToksk_Out_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkToksk_Out.CheckedChanged
         If chkToksk_Out.Checked Then
             txtSeqskCdFr.Enabled = True
             txtSeqskCdTo.Enabled = True
