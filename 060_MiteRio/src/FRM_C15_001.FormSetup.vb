@@ -179,7 +179,7 @@ Partial Public Class FRM_C15_001
     End Sub
 
     '終了処理
-    Private Sub FRM_M32_001_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub FRM_C15_001_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         ' The closing log entry is written before the window bounds are saved.
         FK01_WriteOpeLog("終了", "")
 
