@@ -88,7 +88,7 @@ Partial Class OrderInputForm
         End Try
     End Sub
 
-    Private Sub FRM_D06_001_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub OrderInputForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim ret As Integer
         Dim errMsg As String = ""
         Dim iniValue As String = ""
@@ -280,7 +280,7 @@ Partial Class OrderInputForm
         End Try
     End Sub
 
-    Private Sub FRM_D06_001_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
+    Private Sub OrderInputForm_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
         Dim errMsg As String = ""
         Try
             GetHinCd(errMsg)
@@ -295,7 +295,7 @@ Partial Class OrderInputForm
         End Try
     End Sub
 
-    Private Sub FRM_D06_001_EnabledChanged(sender As Object, e As EventArgs) Handles Me.EnabledChanged
+    Private Sub OrderInputForm_EnabledChanged(sender As Object, e As EventArgs) Handles Me.EnabledChanged
         If Me.Enabled Then
             Me.Cursor = Cursors.Default
             Ani_ProgressRev1.EndDsp()

@@ -20,7 +20,7 @@ Partial Public Class OrderInputForm
     ''' of unsaved input. A refused close returns before the log entry and layout are written, so
     ''' nothing is saved for it.
     ''' </summary>
-    Private Sub FRM_D06_001_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub OrderInputForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Select Case m_Mode
             Case MyMode.Add2, MyMode.Edit3
                 ' Any answer but Yes keeps the form open.
