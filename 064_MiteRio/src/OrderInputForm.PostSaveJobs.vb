@@ -26,7 +26,7 @@ Partial Public Class OrderInputForm
         RaiseEvent_AfterBgwKousin()
     End Sub
 
-    Private Sub FRM_D06_001_AfterBgwKousin(ByRef sender As Object) Handles Me.AfterBgwKousin
+    Private Sub OrderInputForm_AfterBgwKousin(ByRef sender As Object) Handles Me.AfterBgwKousin
         Dim wkMsg As String = ""
         Dim bWindowClose As Boolean = False
 
@@ -47,7 +47,7 @@ Partial Public Class OrderInputForm
             If (m_bLetSokudenSyukko = True) Then
                 ' The shipping slip comes before any purchase-order step. If the slip program was
                 ' launched, the purchase-order question is asked from the KickSyukko branch of
-                ' FRM_D06_001_AfterBgwKick after it closes. If the slip is declined or refused,
+                ' OrderInputForm_AfterBgwKick after it closes. If the slip is declined or refused,
                 ' the question follows here at once.
                 bWindowClose = Sokuden_Syukko(wkMsg)
                 If (bWindowClose = True) Then
@@ -97,7 +97,7 @@ Partial Public Class OrderInputForm
             End If
 
             ' SubAfterKousinBtn follows the same rule here. It is deferred while a launched
-            ' program is still running, and then runs from FRM_D06_001_AfterBgwKick.
+            ' program is still running, and then runs from OrderInputForm_AfterBgwKick.
             If (bWindowClose = False) Then
                 SubAfterKousinBtn()
             End If
@@ -159,7 +159,7 @@ Partial Public Class OrderInputForm
                 Exit Try
             End If
 
-            ' This flag is set only after registration succeeded. FRM_D06_001_AfterBgwKick relies
+            ' This flag is set only after registration succeeded. OrderInputForm_AfterBgwKick relies
             ' on it to clear a registration only when one exists.
             m_BgKick.IsEntryOk = True
 
@@ -243,7 +243,7 @@ Partial Public Class OrderInputForm
                 bgwKick.RunWorkerAsync()
                 wkResult = True
                 ' Only one child program runs at a time, so the function returns right after
-                ' RunWorkerAsync. The next entry is started from FRM_D06_001_AfterBgwKick once
+                ' RunWorkerAsync. The next entry is started from OrderInputForm_AfterBgwKick once
                 ' this worker completes.
                 Exit Do
             Loop
@@ -520,7 +520,7 @@ Partial Public Class OrderInputForm
         RaiseEvent_AfterBgwKick()
     End Sub
 
-    Private Sub FRM_D06_001_AfterBgwKick(ByRef sender As Object) Handles Me.AfterBgwKick
+    Private Sub OrderInputForm_AfterBgwKick(ByRef sender As Object) Handles Me.AfterBgwKick
         Dim PL_ErrMsg As String = ""
         Dim bWindowClose As Boolean = False
 
