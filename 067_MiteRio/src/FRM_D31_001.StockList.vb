@@ -35,13 +35,13 @@ Partial Public Class FRM_D31_001
 
         Dim strNYUUKA_FL As FKDef.genmNyuukaFl
 
-        Dim tmpDate As String = ""
+        Dim strSvrYmd As String = ""
 
         Try
 
             ' KIJUN_YMD is compared with this value as a string. Both must share one format for
             ' the ordering to hold.
-            tmpDate = FK01.gcnnMain.GetSvrTime(True)
+            strSvrYmd = FK01.gcnnMain.GetSvrTime(True)
 
             ' The shared info is reset before it is filled, so values from an earlier call cannot
             ' carry over into this one.
@@ -199,7 +199,7 @@ Partial Public Class FRM_D31_001
 
                             Case FKDef.genmNyuukaFl.All
 
-                                If bolCANCEL_FL = True OrElse FK13_ZAIKO.m_ZaikoInfo.KIJUN_YMD < tmpDate Then
+                                If bolCANCEL_FL = True OrElse FK13_ZAIKO.m_ZaikoInfo.KIJUN_YMD < strSvrYmd Then
 
                                 Else
                                     ' For full arrival, the field 61/62 amounts are swapped for
@@ -225,7 +225,7 @@ Partial Public Class FRM_D31_001
 
                             Case FKDef.genmNyuukaFl.Itibu
 
-                                If bolCANCEL_FL = True OrElse FK13_ZAIKO.m_ZaikoInfo.KIJUN_YMD < tmpDate Then
+                                If bolCANCEL_FL = True OrElse FK13_ZAIKO.m_ZaikoInfo.KIJUN_YMD < strSvrYmd Then
 
                                 Else
                                     ' For partial arrival, the actual quantities are taken off the
