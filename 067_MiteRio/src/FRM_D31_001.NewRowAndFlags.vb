@@ -105,11 +105,11 @@ Partial Public Class FRM_D31_001
 
             With m_SpdInfo
 
-                Dim WW_Dummy As Boolean
+                Dim blnDelChk As Boolean
                 ''削除チェック
-                WW_Dummy = SpdComm.GetCellValue_Boolean(Me.spd1_Main, PI_FirstRow + .Fld(0).Dan, .Fld(0).Retu)
+                blnDelChk = SpdComm.GetCellValue_Boolean(Me.spd1_Main, PI_FirstRow + .Fld(0).Dan, .Fld(0).Retu)
 
-                If WW_Dummy Then
+                If blnDelChk Then
                     Dim r As Integer
 
                     'EDITモード解除（チェック処理用）
@@ -178,12 +178,12 @@ Partial Public Class FRM_D31_001
 
             With m_SpdInfo
 
-                Dim WW_Dummy As Boolean
-                WW_Dummy = SpdComm.GetCellValue_Boolean(Me.spd1_Main, PI_FirstRow + .Fld(28).Dan, .Fld(28).Retu)
+                Dim blnChokusoChk As Boolean
+                blnChokusoChk = SpdComm.GetCellValue_Boolean(Me.spd1_Main, PI_FirstRow + .Fld(28).Dan, .Fld(28).Retu)
 
                 ' The four warehouse fields are cleared only when the tick is on and warehouse use
                 ' is Ari. Unticking does not restore them.
-                If WW_Dummy AndAlso FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
+                If blnChokusoChk AndAlso FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                     '表示保管倉庫クリア
                     Call SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(22).Dan, .Fld(22).Retu, "", False)
                     Call SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(23).Dan, .Fld(23).Retu, "", False)
