@@ -335,8 +335,8 @@ Partial Public Class FRM_D31_001
     Private Function Sokuden_NyukaLabel(ByRef PO_ErrMsg As String) As Boolean
         Sokuden_NyukaLabel = False
         Dim RET As Integer
-        Dim strTmp1 As String = ""
-        Dim strTmp2 As String = ""
+        Dim strKinsiPgId As String = ""
+        Dim strKinsiPgNm As String = ""
 
         Try
             PO_ErrMsg = ""
@@ -364,13 +364,13 @@ Partial Public Class FRM_D31_001
                 End If
 
                 'この端末でDL**を起動することを同時実行ガードテーブルに申告
-                RET = FK01.FK01_FncEntry_PGID(.TagerPdId, strTmp1, strTmp2, PO_ErrMsg, False)
-                ' A positive result means another session holds this PGID and strTmp2 names it. A
+                RET = FK01.FK01_FncEntry_PGID(.TagerPdId, strKinsiPgId, strKinsiPgNm, PO_ErrMsg, False)
+                ' A positive result means another session holds this PGID and strKinsiPgNm names it. A
                 ' negative result keeps the message from the call. Both cases get the menu
                 ' guidance appended.
                 If RET <> 0 Then
                     If RET > 0 Then
-                        PO_ErrMsg = "他端末もしくは自端末で 『" & strTmp2 & "』 が起動されているため、" & ControlChars.CrLf _
+                        PO_ErrMsg = "他端末もしくは自端末で 『" & strKinsiPgNm & "』 が起動されているため、" & ControlChars.CrLf _
                                     & "この端末で 『入荷ラベル』 を起動することはできません。"
                     End If
                     PO_ErrMsg &= vbCrLf & vbCrLf & "即時発行できませんので、後で[メニュー]→[入荷ラベル]で処理して下さい。"
