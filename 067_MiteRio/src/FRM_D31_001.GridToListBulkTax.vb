@@ -177,7 +177,7 @@ Ret:
                 ) As Integer
 
         Dim RtnCode As Integer = -255
-        Dim d As Integer
+        Dim intKaisyuRtn As Integer
 
         Try
             PO_ErrMsg = ""
@@ -224,9 +224,9 @@ Ret:
                 '2020/04/22 標準ビルドへ取り込み
                 m_SirNew.KaisyuMstRec.Initialize()
                 ' The payment method record is chosen by method code and the total amount.
-                d = m_clsKaisyu.GetOneKaisyu(m_sKaisyuCd, m_SirNew.GokeiKin_for_KesaiYoteiData, m_SirNew.KaisyuMstRec, PO_ErrMsg)
+                intKaisyuRtn = m_clsKaisyu.GetOneKaisyu(m_sKaisyuCd, m_SirNew.GokeiKin_for_KesaiYoteiData, m_SirNew.KaisyuMstRec, PO_ErrMsg)
 
-                Select Case d
+                Select Case intKaisyuRtn
                     Case 0
                         '2020/04/22 標準ビルドへ取り込み
 
