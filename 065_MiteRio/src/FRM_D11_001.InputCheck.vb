@@ -56,7 +56,7 @@ Partial Public Class FRM_D11_001
         Dim intRowSt As Integer
         Dim intLineNo_Add As Integer
         Dim blnCancel As Boolean
-        Dim blnTmpSts As Boolean
+        Dim blnKazeiSiyoOn As Boolean
 
         Try
             ' Out values are reset first. Header errors return a control in PO_FocusCtl, grid
@@ -366,10 +366,10 @@ Partial Public Class FRM_D11_001
 
                     '***課税区分関係***
                     If m_UriNew.Bd(intRowIdx).KAZEI_CD <> "" Then
-                        blnTmpSts = False
+                        blnKazeiSiyoOn = False
                         strTmpYMD = ""
                         ' Linear search; only the first entry with a matching tax code counts. If
-                        ' no entry matches, blnTmpSts stays False and the "使用しない" prompt appears.
+                        ' no entry matches, blnKazeiSiyoOn stays False and the "使用しない" prompt appears.
                         ' strTmpYMD stays "", so the start-date check below can never fail for
                         ' that line.
                         For intDanIdx = 0 To m_KazeiUri.Length - 1
@@ -377,14 +377,14 @@ Partial Public Class FRM_D11_001
                                 '税率の発生日を求める
                                 strTmpYMD = m_KazeiUri(intDanIdx).MinSEKOU
                                 If m_KazeiUri(intDanIdx).SIYO_KBN = genmSiyoKbn.SiyoOn Then
-                                    blnTmpSts = True
+                                    blnKazeiSiyoOn = True
                                 End If
                                 Exit For
                             End If
                         Next
 
                         '課税区分
-                        If blnTmpSts = False Then
+                        If blnKazeiSiyoOn = False Then
                             With m_SpdInfo.Fld(fldId.HIN_CD)
                                 PO_ErrRow = intRowSt + .Dan
                                 PO_ErrCol = .Retu
