@@ -174,7 +174,7 @@ Partial Public Class FRM_D11_001
 		' The result stays -255 on every GoTo END_PROC and on an exception. Only a run that
 		' reaches the end returns C_NORMAL.
 		Dim intRtn As Integer = -255
-		Dim intTmp As Integer
+		Dim intCallRtn As Integer
 
 		Dim lstData As New List(Of CLS_D11_Uri.gtypUriHd)
 		Dim rcJyu As CLS_D06_Jyu.gtypJyuHd = Nothing
@@ -210,8 +210,8 @@ Partial Public Class FRM_D11_001
 				' The range search runs from this number to the same number. C_NORMAL means
 				' the slip already exists, 15 means it was not found and entry continues, and any
 				' other code aborts with the message the search left in PO_ErrMsg.
-				intTmp = m_clsUri.GetDenpyoLst(lstData, PO_ErrMsg, True)
-				If intTmp = C_NORMAL Then		'正常終了
+				intCallRtn = m_clsUri.GetDenpyoLst(lstData, PO_ErrMsg, True)
+				If intCallRtn = C_NORMAL Then		'正常終了
 					' The default button is No, so pressing Enter does not create a duplicate
 					' slip.
 					If MessageBox.Show("入力された伝票Noは既に存在していますが、" & vbCrLf & _
@@ -221,7 +221,7 @@ Partial Public Class FRM_D11_001
 						PO_FocusCtl = txtDenNo
 						GoTo END_PROC
 					End If
-				ElseIf intTmp <> 15 Then
+				ElseIf intCallRtn <> 15 Then
 					GoTo END_PROC
 				End If
 			End If
@@ -242,11 +242,11 @@ Partial Public Class FRM_D11_001
 				End If
 
 				'★得意先マスタチェック
-				intTmp = GetTokskStruct(txtTokskCd.Text, "", MstDef.defFindSiyoKbn.All)		'使用区分チェックは中でやっている
+				intCallRtn = GetTokskStruct(txtTokskCd.Text, "", MstDef.defFindSiyoKbn.All)		'使用区分チェックは中でやっている
 
-				If intTmp <> C_NORMAL Then
+				If intCallRtn <> C_NORMAL Then
 					PO_FocusCtl = txtTokskCd
-					If intTmp = 15 Then
+					If intCallRtn = 15 Then
 						PO_ErrMsg = "入力された得意先コードは存在しません。"
 					End If
 					GoTo END_PROC
@@ -279,10 +279,10 @@ Partial Public Class FRM_D11_001
 				ResetKjnDate(m_KjnDate.DefaultDenYmd, m_KjnDate.DefaultDenYmd, False, False)
 
 			Else	'受注からの取り込み処理
-				intTmp = m_clsJyu.GetOneDenpyo(m_Target.JDATA_NO, rcJyu, PO_ErrMsg, False, m_SyukkaInfo)
-				If intTmp <> C_NORMAL Then
+				intCallRtn = m_clsJyu.GetOneDenpyo(m_Target.JDATA_NO, rcJyu, PO_ErrMsg, False, m_SyukkaInfo)
+				If intCallRtn <> C_NORMAL Then
 					PO_FocusCtl = txtJyuNo
-					If intTmp = 15 Then
+					If intCallRtn = 15 Then
 						PO_ErrMsg = "入力された受注Noは存在しません。"
 					End If
 					GoTo END_PROC
@@ -290,20 +290,20 @@ Partial Public Class FRM_D11_001
 
 				'切断指示データの読込み
 				lstCut.Clear()
-				intTmp = m_clsCut.GetOneDenpyo(0, m_Target.JDATA_NO, 0, lstCut, PO_ErrMsg, Nothing)
+				intCallRtn = m_clsCut.GetOneDenpyo(0, m_Target.JDATA_NO, 0, lstCut, PO_ErrMsg, Nothing)
 
 				' Code 15 (no cutting instructions) is accepted, so an order with no cutting data
 				' still converts. Any other failure stops the conversion.
-				If intTmp = C_NORMAL _
-				OrElse intTmp = 15 Then
+				If intCallRtn = C_NORMAL _
+				OrElse intCallRtn = 15 Then
 
 					'伝票日付のデフォルトをセッション日付にする
 					ResetKjnDate(m_KjnDate.DefaultDenYmd, m_KjnDate.DefaultDenYmd, False, False)
 
-					intTmp = GetTokskStruct(rcJyu.TOKSK_CD, rcJyu.SEQSK_CD, MstDef.defFindSiyoKbn.All)
-					If intTmp <> C_NORMAL Then
+					intCallRtn = GetTokskStruct(rcJyu.TOKSK_CD, rcJyu.SEQSK_CD, MstDef.defFindSiyoKbn.All)
+					If intCallRtn <> C_NORMAL Then
 						PO_FocusCtl = txtJyuNo
-						If intTmp = 15 Then
+						If intCallRtn = 15 Then
 							PO_ErrMsg = "システムエラーです。" & vbCrLf & vbCrLf & _
 										"指定受注伝票の得意先コード（" & rcJyu.TOKSK_CD & "）が得意先マスタから削除されているため、" & vbCrLf & _
 										"処理を続行できません"
@@ -331,8 +331,8 @@ Partial Public Class FRM_D11_001
 					End With
 
 					'６−２	受注伝票のデータを売上伝票にコピー
-					intTmp = MakeUriData_From_JyuData(rcJyu, lstCut, m_UriNew, PO_ErrMsg)
-					If intTmp <> C_NORMAL Then
+					intCallRtn = MakeUriData_From_JyuData(rcJyu, lstCut, m_UriNew, PO_ErrMsg)
+					If intCallRtn <> C_NORMAL Then
 						PO_FocusCtl = txtJyuNo
 						GoTo END_PROC
 					End If
