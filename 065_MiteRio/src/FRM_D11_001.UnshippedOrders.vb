@@ -419,26 +419,26 @@ Partial Public Class FRM_D11_001
                 ' weight, and what D08 already holds for the line. For example, ordered INSU 10
                 ' with existing shipment rows of 3 and 4 gives JYU_INSU 10 and SyukkaInsu_Other 7,
                 ' which leaves 3.
-                Dim TmpData As CLS_D06_Jyu.gtypSyukkaInfo = New CLS_D06_Jyu.gtypSyukkaInfo
+                Dim typSyukkaInfo As CLS_D06_Jyu.gtypSyukkaInfo = New CLS_D06_Jyu.gtypSyukkaInfo
 
                 '// 初期化
-                Call TmpData.Initialize()
+                Call typSyukkaInfo.Initialize()
 
                 ' Taken from the parameter rather than the row. The WHERE clause makes the two
                 ' equal.
-                TmpData.JDATA_NO = PI_JDataNo                                                               '// 画面の受注データNo
-                TmpData.JMEI_SEQ = CInt(.Item("JMEI_SEQ"))                                                 '// 受注明細SEQ
+                typSyukkaInfo.JDATA_NO = PI_JDataNo                                                               '// 画面の受注データNo
+                typSyukkaInfo.JMEI_SEQ = CInt(.Item("JMEI_SEQ"))                                                 '// 受注明細SEQ
                 ' Baseline values come from the order line as stored, not from anything edited on
                 ' screen.
-                TmpData.JYU_INSU = CDec(.Item("INSU"))                                                     '// 受注員数（受注データの初期員数を表示）
-                TmpData.JYU_JUR = CDec(.Item("JUR"))                                                       '// 受注重量（受注データの初期重量を表示）
+                typSyukkaInfo.JYU_INSU = CDec(.Item("INSU"))                                                     '// 受注員数（受注データの初期員数を表示）
+                typSyukkaInfo.JYU_JUR = CDec(.Item("JUR"))                                                       '// 受注重量（受注データの初期重量を表示）
                 ' This is the SUM over every D08 row joined for this line, as read by the query
                 ' above.
-                TmpData.SyukkaInsu_Other = CDec(.Item("SyukkaInsu"))                                       '// この受注を元にした出荷員数（今回の出荷元データ以外）
-                TmpData.SyukkaJur_Other = CDec(.Item("SyukkaJur"))                                         '// この受注を元にした出荷重量（今回の出荷元データ以外）
+                typSyukkaInfo.SyukkaInsu_Other = CDec(.Item("SyukkaInsu"))                                       '// この受注を元にした出荷員数（今回の出荷元データ以外）
+                typSyukkaInfo.SyukkaJur_Other = CDec(.Item("SyukkaJur"))                                         '// この受注を元にした出荷重量（今回の出荷元データ以外）
                 ' The entry is added before the status is set to 0. If Add throws, the caller gets
                 ' -255, and at most one entry is added per call.
-                m_SyukkaInfo.Add(TmpData)
+                m_SyukkaInfo.Add(typSyukkaInfo)
 
                 ' Success is set only after every conversion and the Add have passed. Any
                 ' exception above leaves the -255 set at the top.
