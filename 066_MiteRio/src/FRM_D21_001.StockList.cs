@@ -229,12 +229,12 @@ namespace MiteRio
                 {
                     m_MeisaiInput_Souko.Soukoinfo = FK13_ZAIKO.m_ZaikoInfo.Soukoinfo;
                     //自身のテキストボックスに直接値を設定
-                    var cltmp = txtEditorStr_Nm;
+                    var txtEditor = txtEditorStr_Nm;
                     // Marking the editor as modified makes CellUpdateFromEditor write the
                     // warehouse code into the cell. The flag is cleared afterwards so the same
                     // edit is not applied again.
-                    cltmp.Text = m_MeisaiInput_Souko.Soukoinfo.SOUKO_CD;
-                    cltmp.Modified = true;
+                    txtEditor.Text = m_MeisaiInput_Souko.Soukoinfo.SOUKO_CD;
+                    txtEditor.Modified = true;
                     CellUpdateFromEditor(null);
                     txtEditorStr_Nm.Modified = false;
                     bool blnWrk;
