@@ -646,7 +646,7 @@ Partial Public Class StockEntryForm
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub spd1_ButtonClicked(ByVal sender As Object, ByVal e As FarPoint.Win.Spread.EditorNotifyEventArgs) Handles ItemSpread.ButtonClicked
+    Private Sub ItemSpread_ButtonClicked(ByVal sender As Object, ByVal e As FarPoint.Win.Spread.EditorNotifyEventArgs) Handles ItemSpread.ButtonClicked
         Dim nTmpKoumo As Integer
         Dim nTmpIdx As Integer
 
@@ -673,7 +673,7 @@ Partial Public Class StockEntryForm
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub spd1_CellClick(sender As Object, e As FarPoint.Win.Spread.CellClickEventArgs) Handles ItemSpread.CellClick
+    Private Sub ItemSpread_CellClick(sender As Object, e As FarPoint.Win.Spread.CellClickEventArgs) Handles ItemSpread.CellClick
         Dim sErrMsg As String = ""
 
         Try
@@ -708,7 +708,7 @@ Partial Public Class StockEntryForm
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub spd1_EnabledChanged(sender As Object, e As System.EventArgs) Handles ItemSpread.EnabledChanged
+    Private Sub ItemSpread_EnabledChanged(sender As Object, e As System.EventArgs) Handles ItemSpread.EnabledChanged
     End Sub
 
     ''' <summary>
@@ -717,7 +717,7 @@ Partial Public Class StockEntryForm
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub spd1_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ItemSpread.Enter
+    Private Sub ItemSpread_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ItemSpread.Enter
 
         ' マウスダウン時は、スプレッドのMouseDownの中で処理する
         If m_SpdMouseDownFlg = False Then
@@ -741,7 +741,7 @@ Partial Public Class StockEntryForm
     ''' <param name="sender"></param>
     ''' <param name="e">イベント</param>
     ''' <remarks></remarks>
-    Private Sub spd1_EnterCell(sender As Object, e As FarPoint.Win.Spread.EnterCellEventArgs) Handles ItemSpread.EnterCell
+    Private Sub ItemSpread_EnterCell(sender As Object, e As FarPoint.Win.Spread.EnterCellEventArgs) Handles ItemSpread.EnterCell
         ' Cleared here too, because Enter may not fire when moving between cells inside the grid.
         m_SpdMouseDownFlg = False
         ShowEditor(e.Row, e.Column, True, False)
@@ -756,7 +756,7 @@ Partial Public Class StockEntryForm
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub spd1_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles ItemSpread.KeyDown
+    Private Sub ItemSpread_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles ItemSpread.KeyDown
 
         FncItiranKeyDown(sender, e)
 
@@ -768,7 +768,7 @@ Partial Public Class StockEntryForm
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub spd1_LeaveCell(ByVal sender As System.Object, ByVal e As FarPoint.Win.Spread.LeaveCellEventArgs) Handles ItemSpread.LeaveCell
+    Private Sub ItemSpread_LeaveCell(ByVal sender As System.Object, ByVal e As FarPoint.Win.Spread.LeaveCellEventArgs) Handles ItemSpread.LeaveCell
 
 
         ' The editor is hidden on every cell leave, so only one editor is ever shown for the
@@ -784,7 +784,7 @@ Partial Public Class StockEntryForm
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub spd1_LeftChange(sender As Object, e As FarPoint.Win.Spread.LeftChangeEventArgs) Handles ItemSpread.LeftChange
+    Private Sub ItemSpread_LeftChange(sender As Object, e As FarPoint.Win.Spread.LeftChangeEventArgs) Handles ItemSpread.LeftChange
 
         ' コントロールがスクロールアウトしてしまう問題対策
         If Not m_curEditor Is Nothing AndAlso m_curCol >= spd1_Main.FrozenColumnCount Then
@@ -799,9 +799,9 @@ Partial Public Class StockEntryForm
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub spd1_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ItemSpread.MouseDown
+    Private Sub ItemSpread_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ItemSpread.MouseDown
 
-        ' Read by spd1_Enter, which then leaves focus handling to the mouse path.
+        ' Read by ItemSpread_Enter, which then leaves focus handling to the mouse path.
         m_SpdMouseDownFlg = True
 
     End Sub
@@ -812,7 +812,7 @@ Partial Public Class StockEntryForm
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub spd1_TopChange(sender As Object, e As FarPoint.Win.Spread.TopChangeEventArgs) Handles ItemSpread.TopChange
+    Private Sub ItemSpread_TopChange(sender As Object, e As FarPoint.Win.Spread.TopChangeEventArgs) Handles ItemSpread.TopChange
 
         ' コントロールがスクロールアウトしてしまう問題対策
         If Not m_curEditor Is Nothing AndAlso m_curRow >= spd1_Main.FrozenRowCount Then
