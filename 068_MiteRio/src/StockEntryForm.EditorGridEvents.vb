@@ -844,7 +844,7 @@ Partial Public Class StockEntryForm
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub mnuZaiko_Click(sender As System.Object, e As System.EventArgs) Handles StockMenuItem.Click
+    Private Sub StockMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles StockMenuItem.Click
         '在庫一覧表示
         Dim sErrMsg As String = ""
         Try

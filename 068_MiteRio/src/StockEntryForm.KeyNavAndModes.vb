@@ -194,7 +194,7 @@ Partial Public Class StockEntryForm
                         If ChangeMenuEnabled(m_curRow, WrkMsg) <> 0 Then GoTo FncItiranKeyDown_End
 
                         If StockMenuItem.Enabled = True Then
-                            Call mnuZaiko_Click(StockMenuItem, Nothing)
+                            Call StockMenuItem_Click(StockMenuItem, Nothing)
                         End If
                     End If
 
