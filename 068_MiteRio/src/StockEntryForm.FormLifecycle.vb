@@ -118,7 +118,7 @@ Partial Public Class StockEntryForm
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub FRM_D41_001_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub StockEntryForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Dim nRet As Integer
         Dim sErrMsg As String = ""
@@ -394,7 +394,7 @@ Partial Public Class StockEntryForm
     ''' <summary>
     ''' 画面表示完了
     ''' </summary>
-    Private Sub FRM_D41_001_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Shown
+    Private Sub StockEntryForm_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Shown
 
         Dim sErrMsg As String = ""
 
@@ -419,7 +419,7 @@ Partial Public Class StockEntryForm
     ''' Disabling the form shows the wait cursor and progress animation, and re-enabling it ends
     ''' them. A long operation only needs to toggle Enabled.
     ''' </summary>
-    Private Sub FRM_D41_001_EnabledChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.EnabledChanged
+    Private Sub StockEntryForm_EnabledChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.EnabledChanged
         'アニメーション表示のためのイベント
         If (Me.Enabled) Then
             Me.Cursor = Cursors.Default     'マウスポインタをデフォルトにする
@@ -430,7 +430,7 @@ Partial Public Class StockEntryForm
         End If
     End Sub
 
-    Private Sub FRM_D41_001_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub StockEntryForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         ' btnF5 is enabled once an input reports Modified (see NrmCtl_ModifiedChanged). Only
         ' unsaved add or edit input asks for confirmation; delete mode and untouched screens close
         ' without asking.
