@@ -547,7 +547,7 @@ LotChk_End:
         RaiseEvent_AfterBgwKousin()
     End Sub
 
-    Private Sub FRM_D41_001_AfterBgwKousin(ByRef sender As Object) Handles Me.AfterBgwKousin
+    Private Sub StockEntryForm_AfterBgwKousin(ByRef sender As Object) Handles Me.AfterBgwKousin
         Dim L_ErrMsg As String = ""
         Dim L_LeaveOpenMode As Boolean = False
 

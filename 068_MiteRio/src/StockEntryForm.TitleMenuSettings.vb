@@ -26,7 +26,7 @@ Partial Public Class StockEntryForm
     '------------------------------------------------------------------------------------------------------
     'BG処理Ｋｉｃｋ後処理
     '------------------------------------------------------------------------------------------------------
-    Private Sub FRM_D41_001_AfterBgwKick(ByRef PO_Sender As Object) _
+    Private Sub StockEntryForm_AfterBgwKick(ByRef PO_Sender As Object) _
         Handles Me.AfterBgwKick
 
 
