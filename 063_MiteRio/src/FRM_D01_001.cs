@@ -336,7 +336,7 @@ namespace MiteRio
 							With_1.CanEditAsNewRow = true;
 							break;
 
-						case (int)FRM_D01_001.fldId.nounyuNm1:
+						case (int)FRM_D01_001.fldId.jyuSumiFl:
 							With_1.Retu = 3;
 							With_1.Dan = 1;
 							With_1.IsSkip = true;

@@ -11,7 +11,7 @@ namespace MiteRio
         internal enum fldId : int
         {
             // --- 表示項目（SetSpdInfo の並び） ---
-            del, chk, gyoNo, nounyuCd, nounyuNm1, tokuisakiCd, tokuisakiNm1, itemCd, itemNm, makerCd,
+            del, chk, gyoNo, nounyuCd, jyuSumiFl, tokuisakiCd, tokuisakiNm1, itemCd, itemNm, makerCd,
             shijiNo, genryouCd, moveToKyoten, moveToOkite, srTankaLow, slDenKbn, G_loss, tanCd, gotantou, arariKehi,
             zeiKbnNukeF, shokiJu, jyuJisseki, denKanriNo, denKbnNm, nyukaYoteiYmd, kanriYmd, eigyouMemo, shayousuu, jyuSuuryou,
             jyuTanka, saibaiTanka, jyuKingaku1, arariKingaku1, bikou1, bikou2, nounyuShubetu, kanrikbn, bUsedZaiko,
