@@ -993,7 +993,7 @@ Public Class FRM_DL61_001
     Protected Overrides Sub SubF10Syori()
 
         Dim msg As String = ""
-        ' One slot, filled by CheckZenkaiPritner for the single document.
+        ' One slot, filled by CheckZenkaiPrinter for the single document.
         Dim strPrinterNm() As String = {""}
         Dim strDocNm() As String = {C_XLS_SHEET_NM_SEISANSIJI}
 
@@ -1033,7 +1033,7 @@ Public Class FRM_DL61_001
             '-----------------------
             '0.5   前回プリンタの確認
             '-----------------------
-            If CheckZenkaiPritner(strPrinterNm, msg) < 0 Then
+            If CheckZenkaiPrinter(strPrinterNm, msg) < 0 Then
                 Exit Try
             End If
             ' An empty name means the print flag for this document is "0" in the ini. With preview
@@ -1165,7 +1165,7 @@ Public Class FRM_DL61_001
     '           非連続の指定も許容するため帳票事の前回使用プリンタを引数に格納する
     '
     '-----------------------------------------------------------------------------------
-    Private Function CheckZenkaiPritner(ByRef PO_PrinterNm() As String, _
+    Private Function CheckZenkaiPrinter(ByRef PO_PrinterNm() As String, _
                                         ByRef PO_ErrMsg As String) As Integer
 
         Dim RtnCode As Integer = -255

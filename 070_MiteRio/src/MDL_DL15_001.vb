@@ -236,7 +236,7 @@ Module MDL_DL15_001
             '-------------------------------------------------
             '前回のプリンターに設定
             '-------------------------------------------------
-            If CheckZenkaiPritner(PI_Preview, strZenkaiPrinter, PO_ErrMsg) < 0 Then
+            If CheckZenkaiPrinter(PI_Preview, strZenkaiPrinter, PO_ErrMsg) < 0 Then
                 Exit Try
             End If
 
@@ -2292,7 +2292,7 @@ Module MDL_DL15_001
 
     Public m_chkInsatuOn(1) As Ctl_ColorCheck
 
-    Private Function CheckZenkaiPritner(PI_Preview As Boolean, _
+    Private Function CheckZenkaiPrinter(PI_Preview As Boolean, _
                                        ByRef PO_PrinterNm() As String, _
                                        ByRef PO_ErrMsg As String) As Integer
         Dim RtnInt As Integer = C_ERROR

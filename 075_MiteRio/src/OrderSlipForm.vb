@@ -858,7 +858,7 @@ ExitPoint:
         ' acknowledgement, shipping slip. A document whose printer name is empty is skipped.
         Dim strMsg As String = ""
         Dim strPrinterNm As String() = {"", "", ""}
-        ' The index order matches strPrinterNm and the ini keys read in CheckZenkaiPritner.
+        ' The index order matches strPrinterNm and the ini keys read in CheckZenkaiPrinter.
         Dim arrSheetNm As String() = {"注文請書 控", C_XLS_SHEET_NM_COMMON, C_XLS_SHEET_NM_SYUKKO}
 
         Try
@@ -880,7 +880,7 @@ ExitPoint:
                 Exit Sub
             End If
 
-            If CheckZenkaiPritner(strPrinterNm, strMsg) < 0 Then
+            If CheckZenkaiPrinter(strPrinterNm, strMsg) < 0 Then
                 Exit Sub
             End If
 
@@ -994,7 +994,7 @@ ExitPoint:
     ''' <param name="PO_ErrMsg"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Private Function CheckZenkaiPritner(ByRef PO_PrinterNm() As String, ByRef PO_ErrMsg As String) As Integer
+    Private Function CheckZenkaiPrinter(ByRef PO_PrinterNm() As String, ByRef PO_ErrMsg As String) As Integer
         ' Sets one printer name per document, or "" when that document is off. It returns -255
         ' only when a needed printer is missing and preview is off, after showing its own message.
         ' PO_ErrMsg is set only by an exception.

@@ -234,7 +234,7 @@ Partial Public Class DeliveryDocumentForm
 
             ' プリンタの有無,整合性チェック
             Dim iRet As Integer = 0
-            iRet = CheckZenkaiPritner(strPrinterNm, strErrMsg)
+            iRet = CheckZenkaiPrinter(strPrinterNm, strErrMsg)
             If (iRet < 0) Then
                 Exit Sub
             End If
@@ -344,7 +344,7 @@ Partial Public Class DeliveryDocumentForm
 #End Region
 
 #Region "初回印刷(全体設定の印刷設定を参考に)くんのプリンターの確認"
-    Private Function CheckZenkaiPritner(ByRef PO_PrinterNm() As String, ByRef PO_ErrMsg As String) As Integer
+    Private Function CheckZenkaiPrinter(ByRef PO_PrinterNm() As String, ByRef PO_ErrMsg As String) As Integer
         ' Stays -255 on an exception or when no usable printer is found. Only a full pass over all
         ' six documents returns 0.
         Dim iRet As Integer = -255

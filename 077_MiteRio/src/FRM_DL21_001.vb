@@ -895,7 +895,7 @@ Public Class FRM_DL21_001
             End If
 
             ''プレビュー時の印刷先プリンタ
-            If CheckZenkaiPritner(strPrinterNm, strMsg) < 0 Then
+            If CheckZenkaiPrinter(strPrinterNm, strMsg) < 0 Then
                 Exit Sub
             End If
 
@@ -1020,7 +1020,7 @@ Public Class FRM_DL21_001
     ''' <param name="PO_PrinterNm">前回印刷していたプリンタ(b0:見積依頼書 b1:注文書 b2:加工依頼書)</param>
     ''' <returns>0以上 = 成功　　0未満 = エラー</returns>
     ''' <remarks></remarks>
-    Private Function CheckZenkaiPritner(ByRef PO_PrinterNm() As String, ByRef PO_ErrMsg As String) As Integer
+    Private Function CheckZenkaiPrinter(ByRef PO_PrinterNm() As String, ByRef PO_ErrMsg As String) As Integer
         Dim intRtn As Integer = -255
         Dim strWk As String = ""
 
