@@ -276,9 +276,9 @@ Partial Public Class FRM_D11_001
                         If m_MeisaiInput_LotNo.LOT_RENBAN <> 0 Then
                             ' A lot that already has a serial number is searched with its own
                             ' stored dimensions. Otherwise the row's current dimensions are used.
-                            intRtn = GetLotRrenban(intDan, strText, m_MeisaiInput_LotNo.SUNPOU_1, m_MeisaiInput_LotNo.SUNPOU_2, m_MeisaiInput_LotNo.SUNPOU_3, m_MeisaiInput_LotNo.SUNPOU_4, m_MeisaiInput_LotNo, typMsg)
+                            intRtn = GetLotRenban(intDan, strText, m_MeisaiInput_LotNo.SUNPOU_1, m_MeisaiInput_LotNo.SUNPOU_2, m_MeisaiInput_LotNo.SUNPOU_3, m_MeisaiInput_LotNo.SUNPOU_4, m_MeisaiInput_LotNo, typMsg)
                         Else
-                            intRtn = GetLotRrenban(intDan, strText, decLSUNPOU_1, decLSUNPOU_2, decLSUNPOU_3, decLSUNPOU_4, m_MeisaiInput_LotNo, typMsg)
+                            intRtn = GetLotRenban(intDan, strText, decLSUNPOU_1, decLSUNPOU_2, decLSUNPOU_3, decLSUNPOU_4, m_MeisaiInput_LotNo, typMsg)
                         End If
 
                         ' Only 0 counts as found here. Any other return clears the editor and the

@@ -350,7 +350,7 @@ Partial Public Class FRM_D11_001
     ''' weight into m_MeisaiInput_LotNo. Returns 0 when done, 15 when no stock row is found, 100
     ''' when several lots match and none is applied, and -255 on a read error or exception.
     ''' </summary>
-    Private Function GetLotRrenban(PI_FirstRow As Integer, PI_LOT_NO As String, PI_SUNPOU_1 As Decimal, PI_SUNPOU_2 As Decimal, PI_SUNPOU_3 As Decimal, PI_SUNPOU_4 As Decimal,
+    Private Function GetLotRenban(PI_FirstRow As Integer, PI_LOT_NO As String, PI_SUNPOU_1 As Decimal, PI_SUNPOU_2 As Decimal, PI_SUNPOU_3 As Decimal, PI_SUNPOU_4 As Decimal,
                                    ByRef PO_LotInfo As FK13Lot.gtypFK13SelLot, ByRef PO_ErrMsg As String) As Integer
         Dim IntRet As Integer = -255
         ' Must be read before PO_LotInfo.Initialize below, because Initialize clears LOT_RENBAN
@@ -562,7 +562,7 @@ Partial Public Class FRM_D11_001
         End Try
 
 
-        GetLotRrenban = IntRet
+        GetLotRenban = IntRet
 
     End Function
 

@@ -37,7 +37,7 @@ Partial Public Class FRM_D31_001
     ''' placeholder. Exceptions are not rethrown; they end in the message box below.
     ''' </summary>
     Private Sub SpdInput_On_LotNo(ByVal PI_FirstRow As Integer)
-        ' Any text left here when Finally runs is shown once. It is also handed to GetLotRrenban.
+        ' Any text left here when Finally runs is shown once. It is also handed to GetLotRenban.
         Dim WW_ErrMsg As String = ""
 
         Dim WW_Lot_No As String
@@ -96,7 +96,7 @@ Partial Public Class FRM_D31_001
                         m_MeisaiInput_LotNo.Initialize()
 
                         '日付・ロットNo入力エリアで入力したロットNoを基に
-                        WW_RtnSW = GetLotRrenban(PI_FirstRow, WW_Lot_No, m_MeisaiInput_LotNo, WW_ErrMsg)
+                        WW_RtnSW = GetLotRenban(PI_FirstRow, WW_Lot_No, m_MeisaiInput_LotNo, WW_ErrMsg)
 
                         '取得成功
                         If WW_RtnSW = 0 Then

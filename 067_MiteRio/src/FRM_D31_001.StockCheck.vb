@@ -438,7 +438,7 @@ Partial Public Class FRM_D31_001
     ''' <param name="PO_LotInfo">(OUT)ロット情報</param>
     ''' <param name="PO_ErrMsg">(OUT)エラーメッセージ</param>
     ''' <returns>0:正常終了、0以外:エラー</returns>
-    Private Function GetLotRrenban(ByVal PI_FirstRow As Integer _
+    Private Function GetLotRenban(ByVal PI_FirstRow As Integer _
                                    , ByVal PI_LOT_NO As String _
                                    , ByRef PO_LotInfo As FK13Lot.gtypFK13SelLot _
                                    , ByRef PO_ErrMsg As String) As Integer
@@ -446,7 +446,7 @@ Partial Public Class FRM_D31_001
         ' Looks up one lot by its number for the item and warehouse of the block starting at
         ' PI_FirstRow. It returns 0 with PO_LotInfo filled, 15 when the query result is
         ' Com01Err.Inv, 100 when more than one row matches, and -255 otherwise.
-        Const THIS_METHOD_NAME As String = "GetLotRrenban"
+        Const THIS_METHOD_NAME As String = "GetLotRenban"
         Dim intRtn As Integer = -255
         Dim SQLStr As New System.Text.StringBuilder
         Dim udtRet As Com01Def.Com01Err

@@ -10,13 +10,13 @@ Partial Public Class StockEntryForm
     ''' record's first row plus Fld(n).Dan, in column Fld(n).Retu. The found lot is stored in
     ''' m_MeisaiInput_LotNo.
     ''' </summary>
-    Private Function GetLotRrenban(ByVal PI_FirstRow As Integer _
+    Private Function GetLotRenban(ByVal PI_FirstRow As Integer _
                 , ByVal PI_LOT_NO As String, ByVal PI_SUNPOU_1 As Decimal _
                 , ByVal PI_SUNPOU_2 As Decimal, ByVal PI_SUNPOU_3 As Decimal _
                 , ByVal PI_SUNPOU_4 As Decimal, ByRef PO_LotInfo As FK13Lot.gtypFK13SelLot _
                 , ByRef PO_ErrMsg As String) As Integer
 
-        GetLotRrenban = -255
+        GetLotRenban = -255
 
         Dim WW_Ret As Com01Def.Com01Err
         Dim WW_Sql As New System.Text.StringBuilder
@@ -148,7 +148,7 @@ Partial Public Class StockEntryForm
 
             If WW_Ret <> 0 Then
                 If WW_Ret = Com01Def.Com01Err.Inv Then
-                    GetLotRrenban = 15
+                    GetLotRenban = 15
                     Exit Function
                 Else
                     PO_ErrMsg = "倉庫商品累計の読み込みに失敗しました。"
@@ -160,7 +160,7 @@ Partial Public Class StockEntryForm
             ' PO_ErrMsg set. With no row, Rows(0) below throws and the catch returns -255 with the
             ' message filled.
             If WW_DtTmp.Tables(0).Rows.Count > 1 Then
-                GetLotRrenban = 100
+                GetLotRenban = 100
                 Exit Function
             End If
 

@@ -80,9 +80,9 @@ Partial Public Class StockEntryForm
                             ' When a lot was already selected, the lookup uses that lot's
                             ' dimensions and not the row's. Otherwise it uses the dimensions read
                             ' from Fld(7) to Fld(10) at entry.
-                            WW_RtCode = GetLotRrenban(PI_FirstRow, WW_LOT_NO, m_MeisaiInput_LotNo.SUNPOU_1, m_MeisaiInput_LotNo.SUNPOU_2, m_MeisaiInput_LotNo.SUNPOU_3, m_MeisaiInput_LotNo.SUNPOU_4, m_MeisaiInput_LotNo, WW_ERR_MES)
+                            WW_RtCode = GetLotRenban(PI_FirstRow, WW_LOT_NO, m_MeisaiInput_LotNo.SUNPOU_1, m_MeisaiInput_LotNo.SUNPOU_2, m_MeisaiInput_LotNo.SUNPOU_3, m_MeisaiInput_LotNo.SUNPOU_4, m_MeisaiInput_LotNo, WW_ERR_MES)
                         Else
-                            WW_RtCode = GetLotRrenban(PI_FirstRow, WW_LOT_NO, WW_SUNPOU_1, WW_SUNPOU_2, WW_SUNPOU_3, WW_SUNPOU_4, m_MeisaiInput_LotNo, WW_ERR_MES)
+                            WW_RtCode = GetLotRenban(PI_FirstRow, WW_LOT_NO, WW_SUNPOU_1, WW_SUNPOU_2, WW_SUNPOU_3, WW_SUNPOU_4, m_MeisaiInput_LotNo, WW_ERR_MES)
                         End If
 
                         If WW_RtCode = 0 Then
@@ -232,7 +232,7 @@ Partial Public Class StockEntryForm
             Dim st As StackFrame = (New StackTrace).GetFrame(0)
             WW_ERR_MES = ex.Message & vbNewLine & vbNewLine & st.GetMethod.ReflectedType.ToString & vbNewLine & st.GetMethod.Name
         Finally
-            ' WW_ERR_MES is also passed to GetLotRrenban. Whatever it holds at this point is
+            ' WW_ERR_MES is also passed to GetLotRenban. Whatever it holds at this point is
             ' shown, with or without an exception.
             If WW_ERR_MES <> "" Then
                 MessageBox.Show(WW_ERR_MES, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Warning)
