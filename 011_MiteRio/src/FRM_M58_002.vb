@@ -49,7 +49,7 @@ Public Class FRM_M58_002
         End Try
     End Sub
 
-    Private Sub FRM_M58_003_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub FRM_M58_002_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         Select Case e.KeyCode
             Case Keys.Escape
                 ' Handled stops Escape from reaching the focused control. KeyPreview is set in the
