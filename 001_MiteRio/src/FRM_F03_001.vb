@@ -144,7 +144,7 @@ Public Class FRM_F03_001
             ' -255 from the numbering lookup ends loading. bDataView stays False, so all function
             ' keys are disabled.
             If FK01.FK01_GetSaiban_Oya(False, "7", saiban, 0, sErr, iWin, 0) = -255 Then Exit Try
-            If saiban = FKDef.genmSaibanHou.Nyuryoku Then sErr = "システムエラーです。" & vbCrLf & "（採番管理マスタで入庫伝票Noの採番方法が手入力に設定されています。）"
+            If saiban = FKDef.genmSaibanHou.Nyuryoku Then sErr = "システムエラーです。" & vbCrLf & "（採番管理マスタで入庫伝票Noの採番方法が手入力に設定されています。）" : Exit Try
 
             If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", sIni) = 0 Then
                 If IsNumeric(sIni) Then
@@ -406,6 +406,8 @@ Public Class FRM_F03_001
                 Dim sDir As String = ""
                 Dim sFile As String = ""
                 Com05.Com05_PathSeparate(txtFilePath.Text, sDir, sFile)
+                m_sImportDirName = sDir
+                m_sImportFileName = sFile
                 ' The error log goes in the import file's folder and is named C_ERRLOG_FILENAME,
                 ' "_", a 14-digit timestamp (yyyyMMddHHmmss) and ".txt". A new log is written for
                 ' each run within a different second.
@@ -664,7 +666,7 @@ Exit_Try:
             End If
 
             'EPPlus用のオブジェクトを生成
-            Dim pck As OfficeOpenXml.ExcelPackage = New OfficeOpenXml.ExcelPackage(fi)
+            Using pck As OfficeOpenXml.ExcelPackage = New OfficeOpenXml.ExcelPackage(fi)
 
             '新しいシートを作成
             Dim ws As OfficeOpenXml.ExcelWorksheet = pck.Workbook.Worksheets.Add("Sheet1")
@@ -775,6 +777,7 @@ Exit_Try:
             ws.Row(3).Height = 57.0
 
             pck.Save()
+            End Using
 
             ' The saved workbook opens in whatever program is associated with .xlsx.
             System.Diagnostics.Process.Start(saveFileDlg1.FileName())
