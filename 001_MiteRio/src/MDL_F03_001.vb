@@ -568,15 +568,11 @@ Module MDL_F03_001
                     AddToImpErrLst(intRowCnt + 1, "ミルシートNoﾞ「" & datImp.MILL_NO & "」が" & CStr(20) & "バイトを超えています。")
                 End If
 
-                ' IsNumeric fails on an empty string, so a blank 員数 is logged as an error here
-                ' even though the block below would set it to 0.
+                ' Blank and non-numeric 員数 are handled by the block below, which sets a blank to 0.
                 Dim strInsu As String = strFileIRLine(CInt(ImpColIdx.Imp_INSU)).Trim
                 '数値チェック
                 If IsNumeric(strInsu) Then
                     datImp.INSU = CDec(strInsu)
-                Else
-                    '数値型に変換できない場合
-                    AddToImpErrLst(intRowCnt + 1, "入庫員数が不正です。")
                 End If
                 strInsu = strFileIRLine(CInt(ImpColIdx.Imp_INSU)).Trim
                 '数値チェック
@@ -677,7 +673,6 @@ Module MDL_F03_001
                 '金額チェック
                 If output_tar < -999999999D OrElse output_tar > 9999999999D Then
                     AddToImpErrLst(intRowCnt + 1, "金額計算の結果がオーバーフローしました")
-                    Exit Try
                 End If
 
                 ' Rows are added even when errors were logged for them. DataImport rejects the
@@ -809,7 +804,7 @@ Module MDL_F03_001
     ''' <returns>15:該当データなし
     ''' </returns>
     ''' <remarks></remarks>
-    Private Function AddToHinLst(ByVal PI_HinCd As String, ByRef PO_HinLstIdx As Int32, ByRef PO_ErrMsg As String, ByRef PO_LOT_FL As Int32, ByVal PO_KngHsuFl As genmKngHsuFl) As Integer
+    Private Function AddToHinLst(ByVal PI_HinCd As String, ByRef PO_HinLstIdx As Int32, ByRef PO_ErrMsg As String, ByRef PO_LOT_FL As Int32, ByRef PO_KngHsuFl As genmKngHsuFl) As Integer
         Const THIS_METHOD_NAME As String = "AddToHinLst"
         AddToHinLst = C_ERR
         Dim HasErr As Integer
@@ -961,7 +956,7 @@ Module MDL_F03_001
             '事前処理
             PO_ErrMsg = ""
 
-            PI_frmSyori.ShowProgress(enmStepNo.MakeNyuLst, 0, m_ImpLst.Count)
+            PI_frmSyori.ShowProgress(enmStepNo.MakeNyuLst, 0, m_ImpTbl.Rows.Count)
 
             ' Slips are cut whenever the warehouse or the date changes, which only groups
             ' correctly because m_ImpTbl was sorted by warehouse and then date just before this
@@ -1025,7 +1020,7 @@ Module MDL_F03_001
                 End If
 
                 ''処理中は他の操作を行わせない為の制御！
-                PI_frmSyori.ShowProgress(enmStepNo.MakeNyuLst, improw + 1, m_ImpLst.Count)
+                PI_frmSyori.ShowProgress(enmStepNo.MakeNyuLst, improw + 1, m_ImpTbl.Rows.Count)
                 '画面の更新と描画を行う
                 Application.DoEvents()
                 'キャンセルボタンが押下された場合
