@@ -294,8 +294,8 @@ Partial Public Class FRM_LZ21_001
                             End If
 
                             ' The grand total is added only on the sheet built for the last group
-                            ' index, below that sheet's subtotal.
-                            If intGRow = intMaxRow Then
+                            ' that returns rows, below that sheet's subtotal.
+                            If IsLastDataGroup(intGRow, intMaxRow) Then
 
                                 .AddRows(.RowCount, 1)
                                 intSRow = .RowCount - 1
@@ -441,6 +441,17 @@ Partial Public Class FRM_LZ21_001
         End Try
 EndRoutine:
         Return intRtn
+    End Function
+
+    Private Function IsLastDataGroup(ByVal intGRow As Integer, ByVal intMaxRow As Integer) As Boolean
+        Dim rowNext(-1) As DataRow
+        For intNext As Integer = intGRow + 1 To intMaxRow
+            Call GetZaikoGroup(intNext, rowNext)
+            If rowNext.Length <> 0 Then
+                Return False
+            End If
+        Next
+        Return True
     End Function
 
 End Class
