@@ -137,6 +137,7 @@ Partial Public Class FRM_LZ21_001
     Protected Overrides Sub SubF10Syori()
 
         Dim strMsg As String = ""
+        Dim frmVwr As FRM_COM01_Preview = Nothing
 
         Try
             'この関数から抜ける時に、必ずEnabledをTrueに戻す
@@ -181,7 +182,7 @@ Partial Public Class FRM_LZ21_001
             FK01.FK01_WriteOpeLog("印刷", "期間: " & txtKijunYmdFr.Text & _
                                           ", 商品コード: " & txtHinCdFr.Text & " ～ " & txtHinCdTo.Text)
 
-            Dim frmVwr As New FRM_COM01_Preview("商品損益一覧表", _
+            frmVwr = New FRM_COM01_Preview("商品損益一覧表", _
                                                 FK01.gstrMyTmpDirNm & "\商品損益一覧表", _
                                                 strOutPrinter)
             'ドキュメントをビューワコントロールにセットする
@@ -203,7 +204,12 @@ Partial Public Class FRM_LZ21_001
                      oSt.GetMethod().ReflectedType.ToString & vbCrLf & _
                      oSt.GetMethod().Name
         Finally
+            FK01_SetDefaultPrinter(FK01.gstrDefaultPrinterNm)
             Try
+                If frmVwr IsNot Nothing Then
+                    frmVwr.Dispose()
+                    frmVwr = Nothing
+                End If
                 ' The progress form is still open only when PrintCommon left early after creating
                 ' it; it is closed here so an error never leaves it on screen.
                 If m_frmSyori IsNot Nothing Then
