@@ -229,7 +229,7 @@ Partial Public Class FRM_LZ21_001
 
                 '罫線
                 Dim intFirstRow As Integer = m_Design_StartRow + m_xlsOutRowCount
-                .Pos(1, intFirstRow, m_Design_Cols + 1, intFirstRow + m_Design_Rows).Attr.FontStyle = AdvanceSoftware.VBReport.FontStyle.Bold
+                .Pos(1, intFirstRow, m_Design_Cols + 1, intFirstRow + m_Design_Rows - 1).Attr.FontStyle = AdvanceSoftware.VBReport.FontStyle.Bold
 
                 ' On a border failure PrintKeisen has already shown its own message. Here myErrMsg
                 ' stays empty, so nothing is shown twice, the row count is not advanced and -255
