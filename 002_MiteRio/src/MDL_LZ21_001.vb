@@ -54,6 +54,7 @@ Module MDL_LZ21_001
             Me.HinBnrCd3 = ""
             Me.HinBnrCd4 = ""
             Me.HinBnrCd5 = ""
+            Me.HinBnrCd6 = ""
             '帳票オプション
             Me.KaiPage_Kousyu = False
             Me.KaiPage_Keijou = False
