@@ -215,12 +215,12 @@ Partial Public Class FRM_LZ15_001
                             ' ToString turns a DBNull date into an empty string before formatting.
                             .Cells(Row, 7).Value = Com06.Com06_DayFmt(dt.Rows(i)("INOUT_YMD").ToString)              '仕入年月日
                             .Cells(Row, 8).Value = dt.Rows(i).Item("DEN_BNR_NM")
-                            ' And does not short-circuit, so CStr and CInt run on every row
-                            ' whatever the trace direction. A DBNull in DENKU_CD,
-                            ' KANSEI_LOT_RENBAN or LOT_RENBAN throws, and the Catch ends the whole
+                            ' AndAlso short-circuits, so CStr and CInt run only when the earlier
+                            ' tests pass. A DBNull in DENKU_CD, or in KANSEI_LOT_RENBAN or
+                            ' LOT_RENBAN on a matching A11 row, throws, and the Catch ends the whole
                             ' load with RTN_FATALERR. Forward trace highlights the slip number
                             ' only for A11 rows with a nonzero KANSEI_LOT_RENBAN.
-                            If m_Joken.Tuiseki = MDL_LZ15_Main.enmTuiseki.Trace_F And CStr(dt.Rows(i).Item("DENKU_CD")) = "A11" And CInt(dt.Rows(i).Item("KANSEI_LOT_RENBAN")) <> 0 Then
+                            If m_Joken.Tuiseki = MDL_LZ15_Main.enmTuiseki.Trace_F AndAlso CStr(dt.Rows(i).Item("DENKU_CD")) = "A11" AndAlso CInt(dt.Rows(i).Item("KANSEI_LOT_RENBAN")) <> 0 Then
                                 .Cells(Row, 9).BackColor = Color.LightBlue
                             End If
                             ' Backward trace highlights every A13 row, and A11 rows only when
@@ -228,7 +228,7 @@ Partial Public Class FRM_LZ15_001
                             If m_Joken.Tuiseki = MDL_LZ15_Main.enmTuiseki.Trace_B And CStr(dt.Rows(i).Item("DENKU_CD")) = "A13" Then
                                 .Cells(Row, 9).BackColor = Color.LightBlue
                             End If
-                            If m_Joken.Tuiseki = MDL_LZ15_Main.enmTuiseki.Trace_B And CStr(dt.Rows(i).Item("DENKU_CD")) = "A11" And CInt(dt.Rows(i).Item("LOT_RENBAN")) <> 0 Then
+                            If m_Joken.Tuiseki = MDL_LZ15_Main.enmTuiseki.Trace_B AndAlso CStr(dt.Rows(i).Item("DENKU_CD")) = "A11" AndAlso CInt(dt.Rows(i).Item("LOT_RENBAN")) <> 0 Then
                                 .Cells(Row, 9).BackColor = Color.LightBlue
                             End If
                             .Cells(Row, 9).Value = dt.Rows(i).Item("DEN_NO")
