@@ -105,9 +105,12 @@ Partial Public Class FRM_LZ15_001
 
 
             ' 加工したセルが即時修正テキストである場合、次の処理を行う。
-            If (Not (MDL_LZ15_Main.m_Joken.Tuiseki = MDL_LZ15_Main.enmTuiseki.Trace_FE) And e.Column = 5) _
-                AndAlso (New FRM_LZ15_002(Me.spdMain.ActiveSheet.Cells(e.Row, 5).Text.Trim, CInt(Me.spdMain.ActiveSheet.Cells(e.Row, 6).Value))).ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then
-                Exit Sub
+            If (Not (MDL_LZ15_Main.m_Joken.Tuiseki = MDL_LZ15_Main.enmTuiseki.Trace_FE) And e.Column = 5) Then
+                Using frm As New FRM_LZ15_002(Me.spdMain.ActiveSheet.Cells(e.Row, 5).Text.Trim, CInt(Me.spdMain.ActiveSheet.Cells(e.Row, 6).Value))
+                    If frm.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then
+                        Exit Sub
+                    End If
+                End Using
             End If
 
             '即時修正ダブルクリック処理 呼出処理
@@ -253,6 +256,10 @@ Partial Public Class FRM_LZ15_001
 
         Finally
             '終了処理
+            If MDL_LZ15_Main.m_frmSyori IsNot Nothing Then
+                MDL_LZ15_Main.m_frmSyori.Close()
+                MDL_LZ15_Main.m_frmSyori = Nothing
+            End If
             Me.Enabled = True
             Me.Cursor = Cursors.Default
 
@@ -482,6 +489,9 @@ PROC_EXIT:
             m_ListbnrDataNo = New List(Of String)
 
             CreateTreeView(PI_TreeView)
+            If PI_TreeView.Nodes.Count = 0 OrElse m_dtMain.Rows.Count <> 0 Then
+                GoTo PROC_EXIT
+            End If
 
             'ツリー展開
             PI_TreeView.ExpandAll()
@@ -716,6 +726,7 @@ PROC_EXIT:
                     ' new branch starts from the first remaining row; the inner call consumes
                     ' every remaining row, which also ends this loop.
                     CreateTreeView(PI_TreeView)
+                    Exit While
                 End If
             End While
         Catch ex As Exception
