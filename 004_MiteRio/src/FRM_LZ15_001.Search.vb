@@ -110,6 +110,7 @@ Partial Public Class FRM_LZ15_001
                     MakeSunpouMoji = MakeSunpouMoji & " x "
                 End If
                 MakeSunpouMoji = MakeSunpouMoji & ToCurrency(ToEffectiveDigit_Zero(Str(CStr(PI_dr.Item("SUNPOU_4"))), 2)).TrimEnd("0"c).TrimEnd("."c)
+                mvntSunpouTani(3) = PI_dr.Item("SUNPOU_4_TANI")
                 MakeSunpouMoji = MakeSunpouMoji & mvntSunpouTani(3)
             End If
         End If
@@ -301,6 +302,14 @@ Partial Public Class FRM_LZ15_001
                 lblTreeviewInfo.Visible = False
             ElseIf radTrace_Tree.Checked Then
                 ' Trees from the previous search are removed before new ones are built.
+                If Not LotTreeView Is Nothing Then
+                    For i = 0 To LotTreeView.Length - 1
+                        If Not LotTreeView(i) Is Nothing Then
+                            RemoveHandler LotTreeView(i).KeyDown, AddressOf LotTreeView_KeyDown
+                            LotTreeView(i).Dispose()
+                        End If
+                    Next
+                End If
                 pnlTree.Controls.Clear()
                 ' Holds one TreeView per item of cboOrgLotNo, with the same index. SubChangeMode
                 ' relies on this when it focuses LotTreeView(cboOrgLotNo.SelectedIndex).
