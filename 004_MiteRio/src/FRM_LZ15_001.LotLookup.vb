@@ -269,7 +269,9 @@ Partial Public Class FRM_LZ15_001
                     ' uses index 0.
                     If lotList.Count > 1 Then
                         '表示
-                        ShowSansyoForLotRenban(lotList, sel)
+                        If ShowSansyoForLotRenban(lotList, sel) <> 0 Then
+                            Exit Sub
+                        End If
                     End If
 
                     'セット
