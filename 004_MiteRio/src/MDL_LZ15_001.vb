@@ -99,7 +99,7 @@ Module MDL_LZ15_001
                     '処理なし
                 Case Com01Def.Com01Err.Inv
                     PO_ErrMsg = "対象のﾃﾞｰﾀはありません"
-                    iRtn = 15
+                    Return 15
                 Case Com01Def.Com01Err.Err
                     PO_ErrMsg = "生産明細のデータ取得に失敗しました"
                     Return iRtn
