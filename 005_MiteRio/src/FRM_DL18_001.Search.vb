@@ -223,7 +223,7 @@ Partial Public Class FRM_DL18_001
 
             Me.spdBody.Visible = False      'スプレッド
 
-            If Not m_frmSyori Is Nothing Then
+            If m_frmSyori Is Nothing Then
                 frm = Me
                 m_frmSyori = New FRM_COM09_001(frm, True, {"データ取得中", "データ表示中"})
                 m_frmSyori.SetBarValue(1, 0, 0)
