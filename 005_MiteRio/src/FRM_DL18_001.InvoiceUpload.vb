@@ -29,7 +29,7 @@ Partial Public Class FRM_DL18_001
     ''' Builds each target customer's invoice PDF in PI_WRTempDirectory and uploads it to WebReport
     ''' inside its own transaction. It then commits and flags the invoices. Rows without a WebReport
     ''' user are skipped. Returns FK_COMPLETE also when it stops early with a message, and -255
-    ''' after an exception or a failed print or flag update.
+    ''' after an exception, a cancel or a failed print or flag update.
     ''' </summary>
     Protected Function Upload_WR_Denpyo(ByVal PI_WRTempDirectory As String, ByRef PO_UploadFl As Integer, ByRef PO_ErrMsg As String _
                                       ) As Integer
@@ -164,6 +164,7 @@ Partial Public Class FRM_DL18_001
                         ' Set only after BeginTrans succeeds, so a failed BeginTrans reaches
                         ' RoopNext without a rollback.
                         wTork = True
+                        WW_TergetCurrentTransaction = 0
 
                         ' 取引先情報設定
                         m_WRUploadTorihikiskCd = ""
@@ -244,7 +245,8 @@ Partial Public Class FRM_DL18_001
                                 Next
 
                                 GoTo Roopend
-
+                            Else
+                                WW_AllGokeiKin = CType(m_drSeqsk.Item("URI_KIN"), Decimal) + CType(m_drSeqsk.Item("IKKATUZEI"), Decimal)
                             End If
                         End If
 
@@ -268,8 +270,11 @@ Partial Public Class FRM_DL18_001
                         ' 停止ボタン押下の場合は終了
                         If m_frmSyori.CancelClicked Then
                             PO_ErrMsg = "処理を中止しました。"
-                            WW_TergetCurrentTransaction = 1
-                            GoTo RoopNext
+                            If wTork Then
+                                gcnnWReport.RollBack()
+                                wTork = False
+                            End If
+                            Exit Try
                         End If
                     End If
 Roopend:
