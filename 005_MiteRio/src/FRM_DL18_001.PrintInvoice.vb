@@ -111,7 +111,7 @@ Partial Public Class FRM_DL18_001
 
 
                 '課税対象額の表示
-                If m_Joken.injiUriGokei Then
+                If m_Joken.injiUriGokei AndAlso m_Joken.injiKubunKisai Then
                     Print_MeisaiUriGokei()
                 End If
                 If m_Joken.injiKubunKisai Then
