@@ -678,7 +678,7 @@ Partial Public Class FRM_DL18_001
                     ' A flag of 2 writes the tax as a text string in parentheses, so that cell is
                     ' not a number. Any other flag writes the numeric value with the "#,##0"
                     ' format.
-                    If CInt(m_drSeqsk("TAX_PROC_FL")) = 2 Then
+                    If CInt(PI_dr(lc2).Item("TAX_PROC_FL")) = 2 Then
                         '税抜計算(明細ごと)
                         .Cell("**消費税", 0, cyStart).Value = "(" & Com06.ToCurrency(PI_dr(lc2).Item("IKKATUZEI")) & ")"
                         '- 2012/06/23 請求書集約・請求額の単位指定追加 ---------------------------------START
