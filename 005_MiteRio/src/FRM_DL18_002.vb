@@ -235,11 +235,14 @@ Public Class FRM_DL18_002
                     m_cboPrinter(i).AddList(arrPrinterNm(j), arrPrinterNm(j))
                 Next
                 ' The stored printer name only takes effect through the name Com02_CheckWanPrinter
-                ' returns. When that is empty, PrinterNm is matched instead, and only this branch
-                ' falls back to the first printer.
+                ' returns. When that is empty, PrinterNm is matched instead. Both branches fall
+                ' back to the first printer when nothing matches.
                 If strWanPrinter <> "" Then
                     '＊プリンタ名をワンの遷移と合わせる
                     FK04_GetComboSelectIndex(m_cboPrinter(i), strWanPrinter, True, 0, 1)
+                    If m_cboPrinter(i).SelectedIndex = -1 And m_cboPrinter(i).Items.Count > 0 Then
+                        m_cboPrinter(i).SelectedIndex = 0
+                    End If
                 Else
                     FK04_GetComboSelectIndex(m_cboPrinter(i), PrinterNm, True, 0, 1)
                     If m_cboPrinter(i).SelectedIndex = -1 And m_cboPrinter(i).Items.Count > 0 Then
