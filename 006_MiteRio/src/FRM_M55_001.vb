@@ -999,7 +999,7 @@ Public Class FRM_M55_001
                             HideEditor()
 
                             nextRow = m_curRow
-                            nextCol = spdMeisai.ActiveSheet.ColumnCount - 1
+                            nextCol = enmCol.SirTnkNuki
 
                             ShowEditor(nextRow, nextCol)
 
@@ -1308,7 +1308,7 @@ Public Class FRM_M55_001
                     cnt = .RowCount - 2
                 End If
                 '数値まわりの更新値編集
-                For i = 0 To .RowCount - 1
+                For i = 0 To cnt
 
                     '初期化処理
                     sirskHinTnkWork.Initialize()
@@ -1677,7 +1677,7 @@ Public Class FRM_M55_001
                     If m_kengenHyj Or m_kengenUpd Then
                         btnKakutei.Enabled = True
                     Else
-                        btnKakutei.Enabled = True
+                        btnKakutei.Enabled = False
                     End If
 
                     '処理ボタンを使用不可にする
