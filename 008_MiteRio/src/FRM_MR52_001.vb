@@ -770,8 +770,8 @@ Public Class FRM_MR52_001
             lblCounter.Text = String.Format("{0,3}", m_rowIdx + 1) & "/" & String.Format("{0,3}", m_dtMain.Rows.Count)
 
             ' For LOG_FL 1 the user and time come from the Sub row matched above, not from the
-            ' main row. This relies on drSub having been found for this entry.
-            If CInt(dr.Item("LOG_FL")) = 1 Then
+            ' main row. When no Sub row was found for this entry, the main row is used.
+            If CInt(dr.Item("LOG_FL")) = 1 AndAlso drSub IsNot Nothing Then
                 lblInpman.Text = drSub.Item("INP_NM").ToString
                 ' The invariant culture keeps "/" and ":" as the separators whatever the user's
                 ' regional settings are.
