@@ -70,6 +70,7 @@ Public Class CLS_M24_Koza
             ITAKU_NM = ""
             HIKI_FILE_NM = ""
             YAYOI_HJO = ""
+            BUGYO_HJO = ""
             DAIJIN_HJO = ""
             SIYO_KBN = FKDef.genmSiyoKbn.SiyoOn
             TRK_YMD = ""
