@@ -429,6 +429,15 @@ Public Class CLS_M57_HinBnrTanka
         Try
             PO_ErrMsg = ""
 
+            If PI_CanCommit = True Then
+                Rtn = m_Com01.BeginTrans()
+                If Rtn <> Com01Def.Com01Err.Ok Then
+                    PO_ErrMsg = "トランザクションの開始に失敗しました。"
+                    Exit Try
+                End If
+                InTrn = True
+            End If
+
             '-----------------------------------
             'レコードロック
             '-----------------------------------
@@ -460,15 +469,6 @@ Public Class CLS_M57_HinBnrTanka
             SqlStr = SqlStr & " KOUSYU_CD = '" & Replace(PI_UpdStruct.CD, "'", "''") & "' AND "
             SqlStr = SqlStr & " KAISYA_CD = '" & gstrKaiCd & "' "
 
-
-            If PI_CanCommit = True Then
-                Rtn = m_Com01.BeginTrans()
-                If Rtn <> Com01Def.Com01Err.Ok Then
-                    PO_ErrMsg = "トランザクションの開始に失敗しました。"
-                    Exit Try
-                End If
-                InTrn = True
-            End If
 
             Rtn = m_Com01.RunSql(SqlStr, UpdCnt)
 
@@ -690,7 +690,8 @@ Public Class CLS_M57_HinBnrTanka
     '　引数　：  I PI_DelCd     :削除するキー
     '            O PO_ErrMsg    :エラー発生時のエラーメッセージ
     '　戻値　： 使用されていない状態     0
-    '　　　　　 使用されている状態・例外発生時        -255
+    '　　　　　 使用されている状態        15
+    '　　　　　 例外発生時        -255
     '　備考　：
     '---------------------------------------------------------------------------
     Public Function FncDeleteCheck(ByVal PI_DelCd As String, _
@@ -738,11 +739,12 @@ Public Class CLS_M57_HinBnrTanka
                 Ds = New DataSet
                 Rtn = m_Com01.ExecuteAdapter(SqlStr, Ds, "")
 
-                ' Ok means at least one referencing row exists, so the grade is in use and the
-                ' result stays -255. Inv means no reference in this table, and checking moves on
+                ' Ok means at least one referencing row exists, so the grade is in use and 15
+                ' is returned. Inv means no reference in this table, and checking moves on
                 ' to the next one.
                 If Rtn = Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "この" & gstrHIN_BNR1 & "は使用されているため削除できません(" & msgh & "　コード[" & PI_DelCd & "])"
+                    FncDeleteCheck = 15
                     Exit Try
                 ElseIf Not Rtn = Com01Def.Com01Err.Inv Then
                     PO_ErrMsg = "使用チェックに失敗しました(" & msgh & "　コード[" & PI_DelCd & "])"
