@@ -64,7 +64,6 @@ Partial Public Class FRM_FK02_001
                 End Select
             End If
             'radSort Index End
-            radSortCd.Checked = True
 
             'radHinSort Index Start
             If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "HinSort", strPara2) = 0 And
