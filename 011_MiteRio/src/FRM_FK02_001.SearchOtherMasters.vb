@@ -635,7 +635,8 @@ Partial Public Class FRM_FK02_001
                     Case enmHinSort.Km
                         drowWKS = m_ds.Tables(0).Select(shori_fillter, "HIN_KM ASC")
                     Case enmHinSort.BnrSunpou
-                        drowWKS = m_ds.Tables(0).Select(shori_fillter, "HIN_BNR_CD1, SUNPOU_1, SUNPOU_2, SUNPOU_3, SUNPOU_4 ASC")
+                        Dim bnrNo As Integer = If(cboSortBnrSunpou.SelectedIndex >= 0 AndAlso cboSortBnrSunpou.SelectedIndex <= 5, cboSortBnrSunpou.SelectedIndex + 1, 1)
+                        drowWKS = m_ds.Tables(0).Select(shori_fillter, "HIN_BNR_CD" & CStr(bnrNo) & ", SUNPOU_1, SUNPOU_2, SUNPOU_3, SUNPOU_4 ASC")
                     Case Else
                         drowWKS = m_ds.Tables(0).Select(shori_fillter, "HIN_CD ASC")
                 End Select
