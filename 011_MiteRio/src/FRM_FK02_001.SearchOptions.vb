@@ -239,7 +239,7 @@ Partial Public Class FRM_FK02_001
             ' Errors from both the failed read and an exception are shown here once, captioned
             ' with the module name.
             If ErrMsg <> "" Then
-                MessageBox.Show(ErrMsg, C_MODULE_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Me.Invoke(New Func(Of DialogResult)(Function() MessageBox.Show(Me, ErrMsg, C_MODULE_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)))
             End If
         End Try
 
@@ -256,10 +256,10 @@ Partial Public Class FRM_FK02_001
             e.Result = -255
 
             '検索欄の文字列を空白で区切る
-            strBassui = Split(txtAimai.Text, " ")
+            strBassui = Split(CStr(Me.Invoke(New Func(Of String)(Function() txtAimai.Text))), " ")
 
             'ワイルドカードの設定
-            If radBasyoFukumu.Checked Then
+            If CBool(Me.Invoke(New Func(Of Boolean)(Function() radBasyoFukumu.Checked))) Then
                 m_TopWiidCard = "%"
             Else
                 m_TopWiidCard = ""
@@ -308,7 +308,7 @@ Partial Public Class FRM_FK02_001
 
         Finally
             If ErrMsg <> "" Then
-                MessageBox.Show(ErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Me.Invoke(New Func(Of DialogResult)(Function() MessageBox.Show(Me, ErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)))
             End If
         End Try
 
