@@ -1094,7 +1094,7 @@ Partial Class FRM_FK02_001
         'lblHinBnrNm6
         '
         Me.lblHinBnrNm6.AutoSize = True
-        Me.lblHinBnrNm6.Location = New System.Drawing.Point(667, C_OTHER_WIDTH)
+        Me.lblHinBnrNm6.Location = New System.Drawing.Point(667, 69)
         Me.lblHinBnrNm6.Name = "lblHinBnrNm6"
         Me.lblHinBnrNm6.Size = New System.Drawing.Size(134, 18)
         Me.lblHinBnrNm6.TabIndex = 170
