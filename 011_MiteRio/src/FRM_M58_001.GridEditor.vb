@@ -57,7 +57,7 @@ Partial Public Class FRM_M58_001
                         '表示権限 or 更新権限以上ならば、ボタンは使用可能
                         btnKakutei.Enabled = True
                     Else
-                        btnKakutei.Enabled = True
+                        btnKakutei.Enabled = False
                     End If
 
                     '明細
