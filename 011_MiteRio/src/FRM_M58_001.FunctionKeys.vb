@@ -477,6 +477,15 @@ Partial Public Class FRM_M58_001
 
         Try
 
+            Dim spdCur As FarPoint.Win.Spread.FpSpread = spdMeisai_S1
+            If Not m_curEditor Is Nothing Then
+                If m_curEditor.Name = "txtItiranNum_2" Then
+                    spdCur = spdMeisai_S2
+                ElseIf m_curEditor.Name = "txtItiranNum_4" Then
+                    spdCur = spdMeisai_S4
+                End If
+            End If
+
             '2013/04/02 ReturnValueは内部のコントロールからに確定しないと
             '抜けてしまい、取消の意味がなくなる
             HideEditor(spdMeisai_S1, Nothing, True)
@@ -489,7 +498,7 @@ Partial Public Class FRM_M58_001
                 If m_curRow < 0 Then
                     ShowEditor(0, 2, spdMeisai_S1)
                 Else
-                    ShowEditor(m_curRow, m_curCol, spdMeisai_S1)
+                    ShowEditor(m_curRow, m_curCol, spdCur)
                 End If
                 Exit Sub
             End If
@@ -787,7 +796,7 @@ Partial Public Class FRM_M58_001
                             Next
                             ' This also compares against the row that follows, so a repeated size
                             ' is caught on its first occurrence.
-                            If D_Spd.ActiveSheet.Cells(intRow + 1, 2).Text = D_Spd.ActiveSheet.Cells(intRow, 2).Text Then
+                            If intRow < .RowCount - 1 AndAlso D_Spd.ActiveSheet.Cells(intRow + 1, 2).Text = D_Spd.ActiveSheet.Cells(intRow, 2).Text Then
                                 strMsg = "寸法が重複しています"
                                 intMoveRow = intRow
                                 intMoveCol = 2
