@@ -86,17 +86,32 @@ Partial Public Class FRM_M58_001
                                     Else
                                         gtyp_extratnk.SUR_WARI_FL = FKDef.genmWariKbn.Ritu
                                     End If
+                                    If radJurWariFl_S1_TNK.Checked = True Then
+                                        gtyp_extratnk.JUR_WARI_FL = FKDef.genmWariKbn.Tanka
+                                    Else
+                                        gtyp_extratnk.JUR_WARI_FL = FKDef.genmWariKbn.Ritu
+                                    End If
                                 Case 1
                                     If radSurWariFl_S2_TNK.Checked = True Then
                                         gtyp_extratnk.SUR_WARI_FL = FKDef.genmWariKbn.Tanka
                                     Else
                                         gtyp_extratnk.SUR_WARI_FL = FKDef.genmWariKbn.Ritu
                                     End If
+                                    If radJurWariFl_S2_TNK.Checked = True Then
+                                        gtyp_extratnk.JUR_WARI_FL = FKDef.genmWariKbn.Tanka
+                                    Else
+                                        gtyp_extratnk.JUR_WARI_FL = FKDef.genmWariKbn.Ritu
+                                    End If
                                 Case Else
                                     If radSurWariFl_S4_TNK.Checked = True Then
                                         gtyp_extratnk.SUR_WARI_FL = FKDef.genmWariKbn.Tanka
                                     Else
                                         gtyp_extratnk.SUR_WARI_FL = FKDef.genmWariKbn.Ritu
+                                    End If
+                                    If radJurWariFl_S4_TNK.Checked = True Then
+                                        gtyp_extratnk.JUR_WARI_FL = FKDef.genmWariKbn.Tanka
+                                    Else
+                                        gtyp_extratnk.JUR_WARI_FL = FKDef.genmWariKbn.Ritu
                                     End If
                             End Select
 
@@ -176,6 +191,7 @@ Partial Public Class FRM_M58_001
 
             For cntGamen As Integer = 0 To 2
                 workExtraTnk.Clear()
+                lngRet = Com01Def.FUNCTION_UNDEF_ERR_CODE
                 Select Case cntGamen
                     Case 0
                         'スプレッド入力値検証
