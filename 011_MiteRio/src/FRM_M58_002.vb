@@ -331,9 +331,11 @@ Public Class FRM_M58_002
                 Dim strLine As String = ""
                 Dim strJpnColNm As String
                 '標題
-                strLine = "寸法"
+                strLine = ""
                 For colIdx = 0 To PI_OutList.Count - 1
-                    strLine &= vbTab
+                    If colIdx <> 0 Then
+                        strLine &= vbTab
+                    End If
                     strLine &= PI_OutList(colIdx).JpnColNm
                 Next
                 swOut.WriteLine(strLine)
@@ -343,10 +345,11 @@ Public Class FRM_M58_002
                     For rowIdx = 0 To .Rows.Count - 1
                         strLine = ""
                         '鋼種ｺｰﾄﾞ,鋼種名はｸﾞﾙｰﾌﾟの番号なし
-                        colNm = "TABLE_NM" : strLine &= Replace(.Rows(rowIdx)(colNm), vbCrLf, " ")
 
                         For colIdx = 0 To PI_OutList.Count - 1
-                            strLine &= vbTab
+                            If colIdx <> 0 Then
+                                strLine &= vbTab
+                            End If
                             colNm = PI_OutList(colIdx).SqlColNm
                             strJpnColNm = PI_OutList(colIdx).JpnColNm
                             ' Numeric columns that have a format string are formatted, and null
