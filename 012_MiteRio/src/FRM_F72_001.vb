@@ -817,6 +817,14 @@ Public Class FRM_F72_001
                 End If
             End If
 
+            If Not txtSunpou_4_To.Value = 0 Then
+                If txtSunpou_4_To.Value < txtSunpou_4_Fr.Value Then
+                    Me.ActiveControl = txtSunpou_4_To
+                    ErrMsg = "寸法の範囲指定が不正です"
+                    GoTo FncErrCheck_ErrorCheck
+                End If
+            End If
+
             FncErrCheck = 0
             Exit Try
 ' Reached only by GoTo. The message is shown here and ErrMsg is cleared so Finally does not show
