@@ -199,9 +199,11 @@ Public Class FRM_F72_002
             ' hidden DATA_NO column still keeps the key read on double-click.
             spd1_Main.RowCount = DS.Tables(0).Rows.Count
 
-            ' Only the 加算員数単価 column takes the configured decimal places. The other three price
-            ' columns keep the designer's 0.
+            ' All four price columns take the configured decimal places.
             CType(spd1_Main.Columns(CInt(colIdx.UP_SUR_TNK)).CellType, FarPoint.Win.Spread.CellType.CurrencyCellType).DecimalPlaces = gKetaTANKA_SYOSU_DISP
+            CType(spd1_Main.Columns(CInt(colIdx.UP_JUR_TNK)).CellType, FarPoint.Win.Spread.CellType.CurrencyCellType).DecimalPlaces = gKetaTANKA_SYOSU_DISP
+            CType(spd1_Main.Columns(CInt(colIdx.UP_SUR_TNK_CUT)).CellType, FarPoint.Win.Spread.CellType.CurrencyCellType).DecimalPlaces = gKetaTANKA_SYOSU_DISP
+            CType(spd1_Main.Columns(CInt(colIdx.UP_JUR_TNK_CUT)).CellType, FarPoint.Win.Spread.CellType.CurrencyCellType).DecimalPlaces = gKetaTANKA_SYOSU_DISP
 
             For L_Idx1 As Integer = 0 To DS.Tables(0).Rows.Count - 1
                 Dim dr As DataRow = DS.Tables(0).Rows(L_Idx1)
