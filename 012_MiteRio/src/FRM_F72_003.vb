@@ -187,6 +187,7 @@ Public Class FRM_F72_003
             strSQL.AppendLine(" HD.JOKEN_SUNPOU_2_TO, ")
             strSQL.AppendLine(" HD.JOKEN_SUNPOU_4_FR, ")
             strSQL.AppendLine(" HD.JOKEN_SUNPOU_4_TO, ")
+            strSQL.AppendLine(" BD.MEI_SEQ, ")
             strSQL.AppendLine(" BD.JIGYOU_CD, ")
             strSQL.AppendLine(" BD.TANKA_KBN, ")
             strSQL.AppendLine(" BD.TOKSK_RANK_CD, ")
@@ -322,6 +323,13 @@ Public Class FRM_F72_003
                         spd1_Main.Columns(colIdx.KOUSYU_TNK, colIdx.JUR_URI_TNK4_NUKI).Visible = False
                 End Select
             End With
+
+            ' A header with no detail rows comes back as one row with null detail columns, so the
+            ' grid is left empty.
+            If IsDBNull(ds.Tables(0).Rows(0).Item("MEI_SEQ")) Then
+                rtn = 0
+                Exit Try
+            End If
 
             ' Each history detail takes two grid rows. The upper row holds the values before the
             ' change and the lower row the values after, matching the 変更前 and 変更後 header rows. For
