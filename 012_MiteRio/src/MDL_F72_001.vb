@@ -281,6 +281,7 @@ Module MDL_F72_001
                 Case 15
                     wFunctionReturn = 15
                     PO_ErrMsg = "更新対象のマスタはありませんでした"
+                    Exit Try
                 Case 0
                     '正常終了
                 Case Else
@@ -827,6 +828,7 @@ Module MDL_F72_001
                 Case 15
                     wFunctionReturn = 15
                     PO_ErrMsg = "更新対象のマスタはありませんでした"
+                    Exit Try
                 Case 0
                     '正常終了
                 Case Else
@@ -1228,6 +1230,7 @@ Module MDL_F72_001
                 Case 15
                     wFunctionReturn = 15
                     PO_ErrMsg = "更新対象のマスタはありませんでした"
+                    Exit Try
                 Case 0
                     '正常終了
                 Case Else
