@@ -122,7 +122,7 @@ Partial Public Class CutHistoryForm
             ' Both fonts are built from the button's current font, so its family and size carry
             ' over.
             m_fntBold = New Font(btnMoveFirst.Font, btnMoveFirst.Font.Style Or FontStyle.Bold)
-            m_fntUnBold = New Font(btnMoveFirst.Font, btnMoveFirst.Font.Style Xor FontStyle.Bold)
+            m_fntUnBold = New Font(btnMoveFirst.Font, btnMoveFirst.Font.Style And Not FontStyle.Bold)
 
             m_nDataNo = 0
             txtCutNo.Text = ""
