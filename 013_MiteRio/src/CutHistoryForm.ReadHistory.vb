@@ -59,7 +59,8 @@ Partial Public Class CutHistoryForm
             End If
             strSql.AppendLine(" CUTL.KAISYA_CD = '" & gstrKaiCd & "' ")
             strSql.AppendLine("ORDER BY ")
-            strSql.AppendLine(" CUTL.MNT_YMD ")
+            strSql.AppendLine(" CUTL.MNT_YMD, ")
+            strSql.AppendLine(" CUTL.LINE_NO ")
 
             ds = New DataSet
             intErr = gcnnMain.ExecuteAdapter(strSql.ToString, ds, "")
@@ -151,7 +152,7 @@ Partial Public Class CutHistoryForm
             Call SetToStructHd(ds.Tables(0).Rows(0), OneHd)
 
             '明細を取得する
-            If Read_D63_CUT_Bd(OneHd, PO_ErrMsg) < 0 Then
+            If Read_D63_CUT_Bd(OneHd, PO_ErrMsg) <> 0 Then
                 '失敗
                 Exit Try
             End If
@@ -345,8 +346,10 @@ Partial Public Class CutHistoryForm
 
             With PI_OneHd1
                 ' Lines are paired by position, not by LINE_NO, so both bodies must be in the same
-                ' order. Read_D63_CUT_Bd sorts by LINE_NO. If PI_OneHd2 has fewer lines, the index
-                ' throws and the result is -255.
+                ' order. Read_D63_CUT_Bd sorts by LINE_NO. Bodies with different line counts differ.
+                If PI_OneHd2.Bd.Count <> .Bd.Count Then
+                    Exit Try
+                End If
                 For i = 0 To .Bd.Count - 1
                     'キー(明細）
                     If .Bd(i).DATA_NO <> PI_OneHd2.Bd(i).DATA_NO Then
