@@ -356,8 +356,8 @@ Public Module CutLookup
         strSQL.AppendLine("  DR63.JDATA_NO, ")
         strSQL.AppendLine("  DR63.JYU_NO, ")
         strSQL.AppendLine("  DR63.DEN_YMD, ")
-        strSQL.AppendLine("  DR63.TRK_YMD, ")      '現在のデータはtrk_ymdが無い
-        strSQL.AppendLine("  0 AS LOG_FL ")          '非削除
+        strSQL.AppendLine("  DR63.CNTER, ")      '現在のデータはtrk_ymdが無い
+        strSQL.AppendLine("  DR63.LOG_FL ")          '論理削除
         strSQL.AppendLine(" FROM ")
         strSQL.AppendLine("  DR63_CUT_LOG AS DR63 ")
         strSQL.AppendLine(" WHERE ")
