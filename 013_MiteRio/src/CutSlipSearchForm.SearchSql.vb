@@ -282,7 +282,7 @@ Partial Public Class CutSlipSearchForm
                     oSb.AppendLine(" DR63.HIN_CD = '" & Trim(txtHinCd.Text).Replace("'", "''") & "' AND ")
                 End If
                 If Trim(txtTokskCd.Text) <> "" Then
-                    oSb.AppendLine(" DR63.TOKSK_CD = '" & Trim(txtTokskCd.Text).Replace("'", "''") & "' AND ")
+                    oSb.AppendLine(" D06.TOKSK_CD = '" & Trim(txtTokskCd.Text).Replace("'", "''") & "' AND ")
                 End If
                 If Trim(txtBikou_Like.Text) <> "" Then
                     oSb.AppendLine(" (LOWER(DR63.BIKOU) LIKE LOWER(N'%" & Com06.Com06_ForSql(Trim(txtBikou_Like.Text), False) & "%')) AND ")
