@@ -104,7 +104,7 @@ Partial Public Class CutSlipSearchForm
             ' tehai_ri_nm. A negative code leaves the message in sErrMsg.
             If nefs <> 0 Then
                 If nefs > 0 Then
-                    m_sBgErrMsg = "他の端末で 『" & tehai_ri_nm & "』 が起動されているため、" & vbCrLf &
+                    sErrMsg = "他の端末で 『" & tehai_ri_nm & "』 が起動されているため、" & vbCrLf &
                                   "この端末で 『切断参照』 を起動することはできません。"
                 End If
                 Exit Sub
