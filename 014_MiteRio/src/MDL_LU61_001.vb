@@ -64,14 +64,14 @@ Module MDL_LU61_001
             SQL.AppendLine("SELECT")
             SQL.AppendLine("D11.DEN_YMD,")
             SQL.AppendLine("ISNULL(SUM(D12.ZEIOFF),0)AS ZEIOFF,")
-            ' Today's cost comes from GENKA, while the month and year queries use GEN_ZEIOFF.
-            SQL.AppendLine("ISNULL(SUM(D12.GENKA),0) AS GENKA,")
+            ' Today's cost comes from GEN_ZEIOFF, as in the month and year queries.
+            SQL.AppendLine("ISNULL(SUM(D12.GEN_ZEIOFF),0) AS GENKA,")
             ' Gross profit is sales minus cost. For example, 200000 in sales and 150000 in cost
             ' gives ARARI 50000.
-            SQL.AppendLine("ISNULL(SUM(D12.ZEIOFF),0) - ISNULL(SUM(D12.GENKA),0) AS ARARI,")
+            SQL.AppendLine("ISNULL(SUM(D12.ZEIOFF),0) - ISNULL(SUM(D12.GEN_ZEIOFF),0) AS ARARI,")
             ' NULLIF turns zero sales into NULL, so the division cannot fail, and ISNULL reports
             ' that case as 0. With decimal amounts, 50000 / 200000 * 100 gives 25.
-            SQL.AppendLine("ISNULL((SUM(D12.ZEIOFF) - SUM(D12.GENKA))/ NULLIF (SUM (D12.ZEIOFF),0)*100,0) AS ARARIRITU")
+            SQL.AppendLine("ISNULL((SUM(D12.ZEIOFF) - SUM(D12.GEN_ZEIOFF))/ NULLIF (SUM (D12.ZEIOFF),0)*100,0) AS ARARIRITU")
             SQL.AppendLine("FROM D12_URI_BD AS D12")
             ' The WHERE conditions on D11 drop body rows that have no matching header, so this
             ' outer join keeps only matched rows.
