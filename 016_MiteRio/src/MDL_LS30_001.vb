@@ -1004,6 +1004,8 @@ Module MDL_LS30_001
             ' is 0.
             AL_Sql.Append("DELETE FROM WLS30_KAIKAKE_2 ")
             AL_Sql.Append("WHERE ")
+            AL_Sql.Append(" TANID = '" & gstrTanmatu & "' AND ")
+            AL_Sql.Append(" KAISYA_CD ='" & gstrKaiCd & "' AND ")
             AL_Sql.Append(" SIRSK_CD IN ( ")
             AL_Sql.Append(" SELECT WK.SIRSK_CD FROM ")
             AL_Sql.Append(" WLS30_KAIKAKE_2 AS WK ")
