@@ -154,7 +154,7 @@ Public Class FRM_LZ31_001
             If Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "WindowState", strWk) = 0 And strWk <> "" Then
                 If strWk = Me.WindowState.Maximized Then
                     Me.WindowState = FormWindowState.Maximized
-                ElseIf strWk = Me.WindowState.Normal Then
+                ElseIf strWk = Me.WindowState.Minimized Then
                 Else
                     If Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", strWk) = 0 And strWk <> "" Then Me.Width = CInt(strWk)
                     If Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", strWk) = 0 And strWk <> "" Then Me.Height = CInt(strWk)
