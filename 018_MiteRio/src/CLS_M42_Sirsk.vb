@@ -1060,7 +1060,7 @@ GetSirsk_err:
                 strSQL = strSQL & " SK.FAXNO = N'" & SqlStr(.FaxNo) & "' AND "
             End If
             If .MailNo <> "" Then
-                strSQL = strSQL & " SK.MAILNO = N'" & SqlStr(.MailNo) & "' AND "
+                strSQL = strSQL & " SK.MAIL = N'" & SqlStr(.MailNo) & "' AND "
             End If
             If .Url <> "" Then
                 strSQL = strSQL & " SK.URL = N'" & SqlStr(.Url) & "' AND "
@@ -1072,7 +1072,7 @@ GetSirsk_err:
                 strSQL = strSQL & " (SK.SIME_YMD1 LIKE '%" & SqlStr(.SimeYmd_Any) & "%' OR SK.SIME_YMD2 LIKE '%" & SqlStr(.SimeYmd_Any) & "%' OR SK.SIME_YMD3 LIKE '%" & SqlStr(.SimeYmd_Any) & "%') AND "
             End If
             If .GenKakeKbn <> enmFindGenKakeKbn.All Then
-                strSQL = strSQL & " SK.GEN_KAKE_KBN = " & .GenKakeKbn & " AND "
+                strSQL = strSQL & " SK.GENKAKE_FL = " & .GenKakeKbn & " AND "
             End If
             If .SihaHou1 <> enmFindSihaHou.All Then
                 strSQL = strSQL & " SK.SIHA_HOU1 = " & .SihaHou1 & " AND "
@@ -1099,7 +1099,7 @@ GetSirsk_err:
                 strSQL = strSQL & " SK.CHU_PRN_FL = '" & .ChuPrnKbn & "' AND "
             End If
             If .SokudenKbn <> enmFindSokudenKbn.All Then
-                strSQL = strSQL & " SK.SokudenKbn = '" & .SokudenKbn & "' AND "
+                strSQL = strSQL & " SK.SOKUDEN_FL = '" & .SokudenKbn & "' AND "
             End If
             If .SirskSyubetu <> enmFindSirskSyubetu.All Then
                 strSQL = strSQL & " SK.SIRSK_SYUBETU = '" & .SirskSyubetu & "' AND "
@@ -1157,7 +1157,7 @@ GetSirsk_err:
                 strSQL = strSQL & " SK.SOUSAI_TOKSK_CD = '" & SqlStr(.SousaiTokskCd) & "' AND "
             End If
             If .Remark <> "" Then
-                strSQL = strSQL & " SK.REMARK = N'" & SqlStr(.Remark) & "' AND "
+                strSQL = strSQL & " SK.BIKOU = N'" & SqlStr(.Remark) & "' AND "
             End If
             If .SiyoKbn <> defFindSiyoKbn.All Then
                 ' SiyoOnTeisi matches SIYO_KBN 1 or 2; any other choice is compared as its numeric
@@ -2991,7 +2991,7 @@ FncCheckDaijinHjo_End:
             '仕入先分類コード
             If PI_Struct.SIRSK_BNR_CD.Trim() = "" Then
                 TypErrCheck = New MstDef.gtypMstErrCheck
-                TypErrCheck.SetValue("TOKSK_BNR_CD", "仕入先分類コードが指定されていません")
+                TypErrCheck.SetValue("SIRSK_BNR_CD", "仕入先分類コードが指定されていません")
                 ArrayErrCheck.Add(TypErrCheck)
             End If
 
@@ -3067,7 +3067,7 @@ FncCheckDaijinHjo_End:
                     If (PI_Struct.SIME_YMD3 < 0 Or PI_Struct.SIME_YMD3 > 27) _
                     And PI_Struct.SIME_YMD3 <> 99 Then
                         TypErrCheck = New MstDef.gtypMstErrCheck
-                        TypErrCheck.SetValue("SIME_YMD2", "月締の場合、締日３は 0～27または99 のみ設定可能です")
+                        TypErrCheck.SetValue("SIME_YMD3", "月締の場合、締日３は 0～27または99 のみ設定可能です")
                         ArrayErrCheck.Add(TypErrCheck)
                     End If
                     '締日３が０の場合は回収方法コードをクリア
@@ -3842,8 +3842,8 @@ InsertZanData:
             PO_ErrMsg = ""
 
 
-            ' The new row takes TRK_YMD and MNT_YMD from M42_SIRSK rows whose SIHSK_CD is the
-            ' payee. The count check below accepts exactly one inserted row.
+            ' The new row takes TRK_YMD and MNT_YMD from the payee's own M42_SIRSK row. The
+            ' count check below accepts exactly one inserted row.
             Sql = "INSERT INTO M64_SIHSK_ZAN("
             Sql = Sql & " KAISYA_CD, "
             Sql = Sql & " SIHSK_CD, "
@@ -3861,6 +3861,7 @@ InsertZanData:
             Sql = Sql & "FROM M42_SIRSK "
             Sql = Sql & "WHERE "
             Sql = Sql & " KAISYA_CD = '" & FK01.gstrKaiCd & "' AND "
+            Sql = Sql & " SIRSK_CD = '" & SqlStr(PI_SihskCd) & "' AND "
             Sql = Sql & " SIHSK_CD = '" & SqlStr(PI_SihskCd) & "' "
 
 
