@@ -171,7 +171,7 @@ Partial Public Class FRM_FK03_MAC
 
             If intRetc <> 0 Then
                 If intRetc > 0 Then
-                    m_sBgErrMsg = _
+                    sErrMsg = _
                         "他の端末で" & " 『" & sFromPgNm & "』 が起動されているため、" & vbCrLf & _
                         "この端末で" & " 『加工参照』 を起動することはできません。"
                 End If
