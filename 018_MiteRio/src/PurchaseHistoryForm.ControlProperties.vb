@@ -633,7 +633,7 @@ Partial Public Class PurchaseHistoryForm
             .ContentAlignment = ContentAlignment.MiddleLeft     '表示位置
             .AllowSpace = AllowSpace.None                       '空白入力可能フラグ
             .Format = ""                                        '書式フォーマット
-            .AllowSpace = AllowSpace.Both                       '空白入力可能フラグ
+            .AllowSpace = AllowSpace.None                       '空白入力可能フラグ
             .ImeMode = ImeMode.Disable                          'IME入力モード
             .ReadOnly = False
         End With
@@ -643,7 +643,7 @@ Partial Public Class PurchaseHistoryForm
             .ContentAlignment = ContentAlignment.MiddleLeft     '表示位置
             .AllowSpace = AllowSpace.None                       '空白入力可能フラグ
             .Format = ""                                        '書式フォーマット
-            .AllowSpace = AllowSpace.Both                       '空白入力可能フラグ
+            .AllowSpace = AllowSpace.None                       '空白入力可能フラグ
             .ImeMode = ImeMode.Disable                          'IME入力モード
             .ReadOnly = False
         End With
@@ -653,7 +653,7 @@ Partial Public Class PurchaseHistoryForm
             .ContentAlignment = ContentAlignment.MiddleLeft     '表示位置
             .AllowSpace = AllowSpace.None                       '空白入力可能フラグ
             .Format = ""                                        '書式フォーマット
-            .AllowSpace = AllowSpace.Both                       '空白入力可能フラグ
+            .AllowSpace = AllowSpace.None                       '空白入力可能フラグ
             .ImeMode = ImeMode.Disable                          'IME入力モード
             .ReadOnly = False
         End With
@@ -663,7 +663,7 @@ Partial Public Class PurchaseHistoryForm
             .ContentAlignment = ContentAlignment.MiddleLeft     '表示位置
             .AllowSpace = AllowSpace.None                       '空白入力可能フラグ
             .Format = ""                                        '書式フォーマット
-            .AllowSpace = AllowSpace.Both                       '空白入力可能フラグ
+            .AllowSpace = AllowSpace.None                       '空白入力可能フラグ
             .ImeMode = ImeMode.Disable                          'IME入力モード
             .ReadOnly = False
         End With
@@ -673,7 +673,7 @@ Partial Public Class PurchaseHistoryForm
             .ContentAlignment = ContentAlignment.MiddleLeft     '表示位置
             .AllowSpace = AllowSpace.None                       '空白入力可能フラグ
             .Format = ""                                        '書式フォーマット
-            .AllowSpace = AllowSpace.Both                       '空白入力可能フラグ
+            .AllowSpace = AllowSpace.None                       '空白入力可能フラグ
             .ImeMode = ImeMode.Disable                          'IME入力モード
             .ReadOnly = False
         End With
