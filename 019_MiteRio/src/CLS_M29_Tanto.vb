@@ -489,6 +489,7 @@ Public Class CLS_M29_Tanto
             '担当者コードのセット
             Me.m_Joken.Cd1 = PI_Cd
             Me.m_Joken.Cd2 = PI_Cd
+            Me.m_Joken.SiyoKbn = PI_SiyoKbn
 
             strSQL = ""
 
@@ -557,6 +558,8 @@ Public Class CLS_M29_Tanto
 
         Const THIS_METHOD_NAME As String = "FncInsert"
 
+        Dim blnTrans As Boolean = False
+
         Dim strSQL As String
         Dim strErrMsg As String
 
@@ -577,6 +580,7 @@ Public Class CLS_M29_Tanto
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Return intRtn
                 End If
+                blnTrans = True
             End If
 
             strSQL = ""
@@ -651,6 +655,7 @@ Public Class CLS_M29_Tanto
 
             If PI_CanCommit = True Then
                 m_Com01.Commit()
+                blnTrans = False
             End If
 
             intRtn = 0
@@ -663,6 +668,12 @@ Public Class CLS_M29_Tanto
             & objStackTrace.GetMethod.ReflectedType.ToString & vbCrLf _
             & objStackTrace.GetMethod.Name
 
+        Finally
+            '異常終了時はロールバック
+            If intRtn <> 0 And PI_CanCommit And blnTrans Then
+                m_Com01.RollBack()
+                blnTrans = False
+            End If
         End Try
 
         Return intRtn
@@ -1179,6 +1190,7 @@ NorExit:
                 If Com01Ret = Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "この担当者は" & Table_RM _
                     & "で使用されているため削除できません(担当者コード[" & PI_DelCd & "])"
+                    intRtn = 15
                     Return intRtn
                     'その他のエラー
                 ElseIf Com01Ret <> Com01Def.Com01Err.Inv Then
