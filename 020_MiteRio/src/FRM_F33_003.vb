@@ -304,6 +304,7 @@ Public Class FRM_F33_003
         Dim IntColCnt As Integer = 0
         Dim xlSheet As ExcelWorksheet
         Dim frmSyori As FRM_COM09_001 = Nothing
+        Dim xlBook As ExcelPackage = Nothing
 
         Try
             Dim svFileDialog As New SaveFileDialog()
@@ -344,7 +345,7 @@ Public Class FRM_F33_003
             '押されたパスをINIに書き込み()
             Call Com05.Com05_IniSet(gstrMyPgIniFullPath, "LOT情報変更処理", "XlsPath", StrSaveFilePath)
 
-            Dim xlBook As ExcelPackage = New ExcelPackage(fs)
+            xlBook = New ExcelPackage(fs)
 
             'シートの追加
             xlSheet = xlBook.Workbook.Worksheets.Add("LOT情報変更処理")
@@ -492,6 +493,10 @@ Public Class FRM_F33_003
                 If Not frmSyori Is Nothing Then
                     frmSyori.Close()
                     frmSyori = Nothing
+                End If
+                If Not xlBook Is Nothing Then
+                    xlBook.Dispose()
+                    xlBook = Nothing
                 End If
             Catch ex As Exception
             End Try
