@@ -204,7 +204,7 @@ Module MDL_F33_001
                                 End If
                                 'LOT№
                                 If .LotNoAimai <> "" Then
-                                    strBui.AppendLine("R31.LOT_NO LIKE '%" & Replace(.LotNoAimai, "'", "''") & "%' AND ")
+                                    strBui.AppendLine("R33.LOT_NO LIKE '%" & Replace(.LotNoAimai, "'", "''") & "%' AND ")
                                 End If
 
                                 '会社コード
@@ -323,15 +323,16 @@ Module MDL_F33_001
             strBui.AppendLine("ISNULL(R31.SUNPOU_3,0) AS SUNPOU_3, ")
             strBui.AppendLine("ISNULL(R31.SUNPOU_4,0) AS SUNPOU_4, ")
             strBui.AppendLine("ISNULL(M12.JUR_KEI_FL," & 0 & ") AS JUR_KEI_FL, ")
-            strBui.AppendLine("ISNULL(M52.SUNPOU_1_TANI,0) AS SUNPOU_1_TANI, ")
-            strBui.AppendLine("ISNULL(M52.SUNPOU_2_TANI,0) AS SUNPOU_2_TANI, ")
-            strBui.AppendLine("ISNULL(M52.SUNPOU_3_TANI,0) AS SUNPOU_3_TANI, ")
-            strBui.AppendLine("ISNULL(M52.SUNPOU_4_TANI,0) AS SUNPOU_4_TANI ")
+            strBui.AppendLine("ISNULL(M52.SUNPOU_1_TANI,'') AS SUNPOU_1_TANI, ")
+            strBui.AppendLine("ISNULL(M52.SUNPOU_2_TANI,'') AS SUNPOU_2_TANI, ")
+            strBui.AppendLine("ISNULL(M52.SUNPOU_3_TANI,'') AS SUNPOU_3_TANI, ")
+            strBui.AppendLine("ISNULL(M52.SUNPOU_4_TANI,'') AS SUNPOU_4_TANI ")
             strBui.AppendLine("FROM R33_LOT AS R33  ")
             strBui.AppendLine("LEFT JOIN R31_SOUKO_HIN AS R31 ON ")
             strBui.AppendLine("R31.DEN_BNR_CD = R33.DEN_BNR_CD AND ")
             strBui.AppendLine("R31.DATA_NO = R33.DATA_NO AND  ")
             strBui.AppendLine("R31.MEI_SEQ = R33. MEI_SEQ AND ")
+            strBui.AppendLine("R31.LOT_RENBAN = R33.LOT_RENBAN AND ")
             strBui.AppendLine("R31.KAISYA_CD ='" & gstrKaiCd & "' ")
             strBui.AppendLine("LEFT JOIN M52_HIN AS M52 ON ")
             strBui.AppendLine("M52.HIN_CD = R31.HIN_CD AND  ")
