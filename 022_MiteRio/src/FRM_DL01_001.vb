@@ -559,7 +559,7 @@ m_8:
 
             spdBody.Visible = False
 
-            If m_frmSyori IsNot Nothing Then
+            If m_frmSyori Is Nothing Then
                 m_frmSyori = New FRM_COM09_001(Me, True, {"データ取得中", "データ表示中"})
                 m_frmSyori.SetBarValue(1, 0, 0)
             End If
@@ -1719,6 +1719,7 @@ m_8:
                                 End If
                                 .Cell("**品名", 0, intRow).Value = "内消費税(" & m_TotalByZeirit(ii).KAZEI_RM & " " & CStr(m_TotalByZeirit(ii).ZEIRIT) & "%)"
                                 .Cell("**金額", 0, intRow).Value = "(" & m_TotalByZeirit(ii).IKKATUZEI.ToString("#,##0") & ")"
+                                intLineNo += 1
                             End If
                         Next
                     ElseIf (CInt(drM(0)!TAX_PROC_FL) = 1) Or (CInt(drM(0)!TAX_PROC_FL) = 3) Then
@@ -1736,6 +1737,7 @@ m_8:
                             End If
                             .Cell("**品名", 0, intRow).Value = "＊＊　税抜金額(" & m_TotalByZeirit(ii).KAZEI_RM & " " & CStr(m_TotalByZeirit(ii).ZEIRIT) & "%)　＊＊"
                             .Cell("**金額", 0, intRow).Value = m_TotalByZeirit(ii).ZEIOFF.ToString("#,##0")
+                            intLineNo += 1
                             '税率に該当する課税区分があれば、該当する税率データ合計を印字
                             If m_TotalByZeirit(ii).ZEIRIT <> 0 Then
                                 If intLineNo = (C_DSN_MEISAI_CNT * intPgCnt + 1) Then
