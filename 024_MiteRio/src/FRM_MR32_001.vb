@@ -749,6 +749,10 @@ Public Class FRM_MR32_001
                         spd1_Sheet1.Cells(i, enmCol.AftVal).ForeColor = Color.Black
                     End If
                     '------↑------ログ.変更後と次レコード.変更前を比較 ------↑------
+                Else
+                    spd1_Sheet1.Cells(i, enmCol.AftVal).Text = ""
+                    spd1_Sheet1.Cells(i, enmCol.AftVal).BackColor = Color.White
+                    spd1_Sheet1.Cells(i, enmCol.AftVal).ForeColor = Color.Black
                 End If
 
                 If Not drMainBefore Is Nothing Then
@@ -777,8 +781,13 @@ Public Class FRM_MR32_001
             'LOG_FL=1(更新）以外の場合、担当者＝メインテーブルのINP_NM
             '更新の場合、担当者 = 次のレコードのサブテーブルのINP_NM
             If CInt(drMainAfter("LOG_FL")) = 1 Then
-                lblInpman.Text = drSub("INP_NM").ToString
-                txtUpdTime.Text = CDate(drSub("MNT_YMD")).ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo)
+                If Not drSub Is Nothing Then
+                    lblInpman.Text = drSub("INP_NM").ToString
+                    txtUpdTime.Text = CDate(drSub("MNT_YMD")).ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo)
+                Else
+                    lblInpman.Text = ""
+                    txtUpdTime.Text = ""
+                End If
             Else
                 lblInpman.Text = drMainAfter("INP_NM").ToString
                 txtUpdTime.Text = CDate(drMainAfter("MNT_YMD")).ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo)
