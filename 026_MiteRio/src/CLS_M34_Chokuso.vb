@@ -144,6 +144,7 @@ Public Class CLS_M34_Chokuso
             Nm_Like = ""
             Km_Like = ""
             Rm_Like = ""
+            SirskCd = ""
             PostNo = ""
             Adr_Like = ""
             TelNo = ""
