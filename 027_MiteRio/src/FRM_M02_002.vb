@@ -706,8 +706,8 @@ Public Class FRM_M02_002
                         End If
                         '動作を無効にする
                         e.Handled = True
-                        ' End targets the Cnter column index.
-                        ShowEditor(m_curRow, enmCol.Cnter)
+                        ' End targets the last visible column, MonSimymd12.
+                        ShowEditor(m_curRow, enmCol.MonSimymd12)
                     End If
                 Case Else
                     '他のキーに処理をさせる
@@ -796,12 +796,14 @@ Public Class FRM_M02_002
                 ' The last row's delete box is forced on and locked. Only that row has the
                 ' checkbox style, so the user cannot toggle any box here. SetLineBackColor below
                 ' then draws that row in the deleted-row colour.
-                .Cells(.RowCount - 1, 0).Value = CINT_DELFLG_ON
-                .Cells(.RowCount - 1, 0).Locked = True
+                If .RowCount <> 0 Then
+                    .Cells(.RowCount - 1, 0).Value = CINT_DELFLG_ON
+                    .Cells(.RowCount - 1, 0).Locked = True
+                End If
             End With
 
             'データがある状態で色つけ処理
-            Call SetLineBackColor(spdMain.ActiveSheet.RowCount - 1)
+            If spdMain.ActiveSheet.RowCount <> 0 Then Call SetLineBackColor(spdMain.ActiveSheet.RowCount - 1)
             '最終行を元に追加、チェックした最終行を削除できる
             btnAdd.Enabled = True
             btnDelete.Enabled = True
@@ -1031,6 +1033,7 @@ Public Class FRM_M02_002
             strMsg = ex.Message & vbNewLine & vbNewLine _
                 & wSt.GetMethod().ReflectedType.ToString & vbNewLine _
                 & wSt.GetMethod().Name
+            MessageBox.Show(strMsg, CSTR_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Try
     End Sub
 
@@ -1057,6 +1060,7 @@ Public Class FRM_M02_002
             ' Blocks the worker thread until the closing-date change program exits, so completion
             ' and the reload happen only after it closes.
             srprc.WaitForExit()
+            srprc.Dispose()
 
             Me.m_BgKick.IsKickOk = False
             Me.m_BgKick.IsEntryOk = False
@@ -1067,6 +1071,7 @@ Public Class FRM_M02_002
             strMsg = ex.Message & vbNewLine & vbNewLine _
                 & st.GetMethod().ReflectedType.ToString & vbNewLine _
                 & st.GetMethod().Name
+            Me.m_BgKick.ErrMsg = strMsg
         End Try
     End Sub
 
@@ -1090,6 +1095,10 @@ Public Class FRM_M02_002
         Dim i As Integer
 
         Try
+            If Me.m_BgKick.ErrMsg <> "" Then
+                MessageBox.Show(Me.m_BgKick.ErrMsg, CSTR_MSGBOX_TITLE,
+                                MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            End If
             ' The registration is cleared only when it succeeded but the launch did not, because
             ' Process.Start threw before IsKickOk was set. After a normal run, DoWork has already
             ' reset both flags, so nothing is cleared here.
@@ -1159,6 +1168,7 @@ Public Class FRM_M02_002
                         Exit Do
 
                     End If
+                    sbMsg.Clear()
                     sbMsg.AppendFormat(CMSG_W_EXE_OPEN_01 & vbCrLf,
                                        strTargetPgId, strTargetPgNm)
                     sbMsg.AppendFormat(CMSG_W_EXE_OPEN_02, strSyoriNm)
@@ -1168,7 +1178,7 @@ Public Class FRM_M02_002
                             MessageBoxButtons.OKCancel,
                                     MessageBoxIcon.Exclamation)) Then
 
-                        Return String.Empty
+                        Return DialogResult.Cancel.ToString
 
                     End If
                 Else
