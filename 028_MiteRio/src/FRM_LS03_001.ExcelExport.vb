@@ -187,7 +187,7 @@ Partial Public Class FRM_LS03_001
                                 WrtStr = WrtStr & Format(0, gusrFK12_ColSelect(j).FormatStr)
                             End If
                         ElseIf gusrFK12_ColSelect(j).SaveColNm = "SIME_YMD" Then
-                            WrtStr = WrtStr & Com06_99toDD(CStr(dt.Rows(i).Item(AcsIdx)))
+                            WrtStr = WrtStr & If(dt.Rows(i).IsNull(AcsIdx), "", Com06_99toDD(CStr(dt.Rows(i).Item(AcsIdx))))
                         Else
                             If (dt.Rows(i).IsNull(AcsIdx) = False) Then
                                 ' Line breaks become spaces so each record stays on one line of
