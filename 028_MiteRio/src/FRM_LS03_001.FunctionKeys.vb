@@ -133,7 +133,7 @@ Partial Public Class FRM_LS03_001
 
                 If ii = 0 Then
                     m_shtHyo.Cells(ii, 1, ii + m_curJoken.LineCount - 1, m_shtHyo.ColumnCount - 1).BackColor = Color.White
-                ElseIf m_shtHyo.Cells(ii - 1, 0).Text = "" Then
+                ElseIf m_shtHyo.Cells(ii - 1, 0).Text = "" AndAlso m_shtHyo.Cells(ii - 1, 1).BackColor = gcolorLightBlue Then
                     m_shtHyo.Cells(ii, 1, ii + m_curJoken.LineCount - 1, m_shtHyo.ColumnCount - 1).BackColor = Color.White
                 ElseIf m_shtHyo.Cells(ii - 1, 1).BackColor = gcolorLightBlue Then
                     m_shtHyo.Cells(ii, 1, ii + m_curJoken.LineCount - 1, m_shtHyo.ColumnCount - 1).BackColor = Color.White
@@ -242,11 +242,13 @@ Partial Public Class FRM_LS03_001
 
             ' Process.Start returns Nothing when no new process is started. The program is already
             ' registered as started at this point.
-            If Process.Start(m_exePath_SirInp, PI_Cmd) Is Nothing Then
+            Dim L_Proc As Process = Process.Start(m_exePath_SirInp, PI_Cmd)
+            If L_Proc Is Nothing Then
                 '起動失敗時
                 PO_ErrMsg = "プログラムの起動に失敗しました。" & vbCrLf & PO_ErrMsg
                 Exit Try
             End If
+            L_Proc.Dispose()
 
             ' Waits until the launched program records a nonzero HWND in C14_ACTIVE_PG. Each poll
             ' sleeps 100 ms, and the loop stops after the 51st not-found result, so the wait is
