@@ -673,7 +673,7 @@ Partial Public Class FRM_LS03_001
         model.JpnColNm = "定尺長さ"
         ' This reads the standard length from the product master (HN), while the 長さ column above
         ' reads the slip line's own length (SB). The two can differ for the same product.
-        model.SqlColNm = "HN.SUNPOU_4 "
+        model.SqlColNm = "HN.SUNPOU_4 AS TEIJYAKU "
         model.SaveColNm = "TEIJYAKU"
         model.XlsDataType = FK12.enmExpExcelFormat.xlGeneral
         model.FormatStr = gstrFmtSunpouSyosuDisp
