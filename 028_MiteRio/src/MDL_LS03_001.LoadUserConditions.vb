@@ -422,9 +422,9 @@ Partial Module MDL_LS03_001
 			If Not (rowFind Is Nothing) Then PO_Joken.HinBnrCd3 = rowFind.Item("UNYO_VAL")
 			rowFind = dt.Rows.Find(wKey & "HinBnrCd4")
 			If Not (rowFind Is Nothing) Then PO_Joken.HinBnrCd4 = rowFind.Item("UNYO_VAL")
-			' The lookup key here is wKey & "2" while the target field is HinBnrCd5; other code
+			' The lookup key here is wKey & "HinBnrCd5" and the target field is HinBnrCd5; other code
 			' reading or writing this setting must use the same key.
-			rowFind = dt.Rows.Find(wKey & "2")
+			rowFind = dt.Rows.Find(wKey & "HinBnrCd5")
 			If Not (rowFind Is Nothing) Then PO_Joken.HinBnrCd5 = rowFind.Item("UNYO_VAL")
 			rowFind = dt.Rows.Find(wKey & "HinBnrCd6")
 			If Not (rowFind Is Nothing) Then PO_Joken.HinBnrCd6 = rowFind.Item("UNYO_VAL")
