@@ -84,7 +84,7 @@ Partial Module MDL_LS03_001
             Case "担当者ｺｰﾄﾞ"
                 udtCell.fieldSQL = "SH.TAN_CD"
                 udtCell.fieldNm = "TAN_CD"
-                udtCell.cellWidth = 4
+                udtCell.cellWidth = 110
             Case "担当者名"
                 ' A missing or NULL master name comes back as a single space rather than NULL. The
                 ' 商品分類 and 仕入先分類 columns below use an empty string instead.
