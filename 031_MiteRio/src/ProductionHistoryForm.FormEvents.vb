@@ -141,7 +141,7 @@ Private Sub ProductionHistoryForm_Load(sender As System.Object, e As System.Even
 
         'フォント生成
         m_fntBold = New Font(btnMoveFirst.Font, btnMoveFirst.Font.Style Or FontStyle.Bold)
-        m_fntUnBold = New Font(btnMoveFirst.Font, btnMoveFirst.Font.Style Xor FontStyle.Bold)
+        m_fntUnBold = New Font(btnMoveFirst.Font, btnMoveFirst.Font.Style And Not FontStyle.Bold)
 
         'データを全てクリア
         m_nDataNo = 0
