@@ -404,7 +404,7 @@ Partial Class ProductionHistoryForm
             lblInsu.Text = Format(HdFix.Hd_INSU, gstrFmtSurSyosuDisp)       '数量用少数桁数設定
             QuantityLabel.Text = Format(HdFix.Hd_JUR, gstrFmtJurSyosuDisp)         '重量用桁数設定
             lblTankaInsu.Text = Format(HdFix.Hd_TANKA_INSU, gstrFmtTankaSyosuDisp)  '単価（数量あたり）
-            lblTankaJur.Text = Format(HdFix.Hd_TANKA_JUR, gstrFmtJurSyosuDisp)    '単価（重量あたり）
+            lblTankaJur.Text = Format(HdFix.Hd_TANKA_JUR, gstrFmtTankaSyosuDisp)    '単価（重量あたり）
 
             'メモボタン表示
             g_sMemo = HdFix.MEMO                                      'メモ
