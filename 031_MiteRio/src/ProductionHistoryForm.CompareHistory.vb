@@ -131,10 +131,11 @@ Partial Public Class ProductionHistoryForm
             End With
 
             'BODYリスト一致チェック
+            If PI_OneHd1.Bd.Count <> PI_OneHd2.Bd.Count Then Exit Try
             For i As Integer = 0 To PI_OneHd1.Bd.Count - 1
                 With PI_OneHd1.Bd(i)
-                    ' The loop count comes from PI_OneHd1. If PI_OneHd2.Bd has fewer entries,
-                    ' Bd(i) throws and the Catch returns -255 instead of 50.
+                    ' The loop count comes from PI_OneHd1. The counts are checked as equal
+                    ' above, so Bd(i) also exists in PI_OneHd2.Bd.
                     If .LINE_NO <> PI_OneHd2.Bd(i).LINE_NO Then Exit Try        'LINE_NO
                     If .HIN_CD <> PI_OneHd2.Bd(i).HIN_CD Then Exit Try          '品CD
                     If .HIN_NM <> PI_OneHd2.Bd(i).HIN_NM Then Exit Try          '品名
