@@ -426,6 +426,7 @@ Public Class CLS_M56_SurTnk
 
             If PI_HinCd.Trim = "" Then
                 PO_ErrMsg = "商品コードが指定されていません"
+                Exit Function
             End If
 
             '条件の初期化と設定
