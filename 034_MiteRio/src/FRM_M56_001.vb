@@ -492,7 +492,7 @@ Public Class FRM_M56_001
     End Sub
 
     Private Sub spdMeisai_TopChange(sender As Object, e As TopChangeEventArgs) Handles spdMeisai.TopChange
-        If m_curEditor Is Nothing Then Exit Sub
+        If m_kengenUpd = False Then Exit Sub
 
         ' Frozen rows do not scroll, so the editor needs no repositioning for them.
         If m_curRow < spdMeisai.ActiveSheet.FrozenRowCount Then Exit Sub
@@ -1419,11 +1419,13 @@ btnF9.Enter, btnF10.Enter, btnF11.Enter, btnF12.Enter
             strMsg = ex.Message & vbCrLf & vbCrLf & excStack.GetFrame(0).GetMethod().ReflectedType.ToString & vbCrLf & excStack.GetFrame(0).GetMethod().Name
 
         Finally
-            ' This runs on success too, so the form is enabled again before bgWorkerHyoji starts
-            ' loading.
-            Me.Enabled = True
-            Me.Cursor = Cursors.Default
-            Ani_ProgressRev1.EndDsp()
+            ' This runs only on failure. On success the form stays disabled until bgWorkerHyoji
+            ' finishes loading.
+            If intRtn <> 0 Then
+                Me.Enabled = True
+                Me.Cursor = Cursors.Default
+                Ani_ProgressRev1.EndDsp()
+            End If
 
             If strMsg <> "" Then
                 MessageBox.Show(strMsg, "数量別売上単価登録", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -1743,7 +1745,8 @@ btnF9.Enter, btnF10.Enter, btnF11.Enter, btnF12.Enter
     End Function
 
     ''' <summary>
-    ''' Runs the save off the UI thread. The result is 0 on success and -255 on any failure.
+    ''' Runs the save for the background worker. The grid is read and saved on the UI thread. The
+    ''' result is 0 on success and -255 on any failure.
     ''' </summary>
     Private Sub bgWorkerKousin_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bgWorkerKousin.DoWork
         Try
@@ -1753,7 +1756,7 @@ btnF9.Enter, btnF10.Enter, btnF11.Enter, btnF12.Enter
             Dim intRtn As Integer = -255
 
             '更新処理
-            intRtn = KousinTokskHinTnk()
+            intRtn = CInt(Me.Invoke(New Func(Of Integer)(AddressOf KousinTokskHinTnk)))
             e.Result = intRtn
 
         Catch ex As Exception
