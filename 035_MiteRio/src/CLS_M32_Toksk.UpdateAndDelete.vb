@@ -335,7 +335,11 @@ L_Exit_Function:
 
 
             If PI_CanCommit = True Then
-                m_Com01.Commit()
+                cErr = m_Com01.Commit()
+                If cErr <> Com01Def.Com01Err.Ok Then
+                    PO_ErrMsg = "コミットに失敗しました。"
+                    GoTo L_Exit_Function
+                End If
                 ' Clearing the flag keeps the Finally block from rolling back a transaction that
                 ' is already committed.
                 bTransStart = False
