@@ -142,7 +142,7 @@ Partial Public Class CLS_M32_Toksk
                     If ((0 > PI_Struct.SIME_YMD3) Or (PI_Struct.SIME_YMD3 > 27)) And (PI_Struct.SIME_YMD3 <> 99) Then
 
                         Dim errStr As New MstDef.gtypMstErrCheck
-                        errStr.SetValue("SIME_YMD2", "月締の場合、締日３は 0～27または99 のみ設定可能です")
+                        errStr.SetValue("SIME_YMD3", "月締の場合、締日３は 0～27または99 のみ設定可能です")
                         strErrLst.Add(errStr)
 
                     End If
