@@ -1410,6 +1410,8 @@ Public Class Ctl_GcCdBox
                     Case CdBoxMstType.Unsou
                         nRec = FK02_Search_Unsou(Me.Text, True, m_SiyoFlg)
                         If nRec = 0 Then
+                            m_bolSansyoSelected = True
+
                             usrUnsou = gusrFK02_Unsou
                             With usrUnsou
                                 If Me.Text <> .UNSOU_CD Then bolChangeText = True
