@@ -70,7 +70,7 @@ Public Module FKDef
 
     '金額
     Public Const GC_KIN_MAX As Decimal = 9999999999D
-    Public Const GC_KIN_MIN As Decimal = -999999999
+    Public Const GC_KIN_MIN As Decimal = -9999999999D
     ''' <summary>
     ''' Ten digits give 9999999999, which is above Integer's 2147483647, so this bound has to be
     ''' Decimal. In-range inputs can still multiply past it: a quantity of 9999999 times a unit
