@@ -49,7 +49,7 @@ Partial Public Class FRM_FK02_001
             End Select
 
             'デフォルト
-            radSortCd.Checked = True
+            radHinSortCd.Checked = True
             Select Case Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "HinSort", iniDefaultVal)
                 Case 0
                     If Not iniDefaultVal = "" Then
