@@ -592,6 +592,8 @@ Partial Public Class FRM_FK02_001
                 ' KO. references become column names carrying the M59_ prefix, the form the loaded
                 ' table's columns are matched by.
                 w_sql = w_sql.Replace("KO.", "M59_")
+                ' DataTable.Select takes plain quoted literals, so the N prefix is dropped.
+                w_sql = w_sql.Replace("LIKE N'", "LIKE '")
                 Dim dt_temp As New DataTable
                 ' Clone copies only the schema, so dt_temp starts with no rows.
                 dt_temp = m_ds.Tables(0).Clone
@@ -601,7 +603,9 @@ Partial Public Class FRM_FK02_001
                     Case enmHinSort.Km
                         dt_temp2 = m_ds.Tables(0).Select(w_sql, "HIN_KM ASC")
                     Case enmHinSort.BnrSunpou
-                        dt_temp2 = m_ds.Tables(0).Select(w_sql, "HIN_BNR_CD1, SUNPOU_1, SUNPOU_2, SUNPOU_3, SUNPOU_4 ASC")
+                        Dim w_bnr As Integer = cboSortBnrSunpou.SelectedIndex + 1
+                        If w_bnr < 1 Or w_bnr > 6 Then w_bnr = 1
+                        dt_temp2 = m_ds.Tables(0).Select(w_sql, "HIN_BNR_CD" & w_bnr & ", SUNPOU_1, SUNPOU_2, SUNPOU_3, SUNPOU_4 ASC")
                     Case Else
                         dt_temp2 = m_ds.Tables(0).Select(w_sql, "HIN_CD ASC")
                 End Select
