@@ -408,6 +408,8 @@ Partial Public Class CutDetailPrintForm
 
         Try
 
+            If ErrCheck(strErrMsg) < 0 Then Exit Sub
+
             Me.Enabled = False
             Me.Cursor = Cursors.WaitCursor
 
