@@ -173,7 +173,7 @@ Partial Public Class CutDetailPrintForm
 
     Private Sub btnSelectOutput_Click(sender As Object, e As EventArgs) Handles btnSelectOutput.Click
 
-        Dim frm As New FRM_LZ63_003()
+        Using frm As New FRM_LZ63_003()
         ' Cancelling the picker leaves the cell unchanged.
         If frm.ShowDialog() <> DialogResult.OK Then Exit Sub
 
@@ -188,6 +188,7 @@ Partial Public Class CutDetailPrintForm
             'ユーザー定義設定
             ClearIniWidth()
         End With
+        End Using
 
     End Sub
 
