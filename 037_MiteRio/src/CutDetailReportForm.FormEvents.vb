@@ -102,6 +102,7 @@ Partial Public Class CutDetailReportForm
 
             ' スプレッド定義
             If SetSpdDefine() <> 0 Then
+                Me.DialogResult = System.Windows.Forms.DialogResult.Abort
                 Exit Try
             End If
 
