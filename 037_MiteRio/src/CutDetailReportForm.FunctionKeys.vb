@@ -270,6 +270,8 @@ Partial Public Class CutDetailReportForm
                 Exit Sub
             End If
 
+            If e.ColumnHeader Then Exit Sub
+
             Dim buf As String
             buf = Trim(Me.spdMain.ActiveSheet.Cells(e.Row, 0).Text)
 
@@ -327,6 +329,7 @@ Partial Public Class CutDetailReportForm
                 WW_ErrMsg = "プログラムの起動に失敗しました。" & vbCrLf & WW_ErrMsg
                 Exit Sub
             End If
+            WW_Proc.Dispose()
 
             Dim WW_Cnt As Integer = 0
 ' Retry loop: each pass waits 100 ms, then looks for this terminal's registration. A result of 15
@@ -730,10 +733,10 @@ RETRY_READ_NSKINP_HWND:
                 WW_Kensaku = m_curJoken.Key(1)
             End If
             If Not Trim(m_curJoken.Key(2)) = "" Then
-                WW_Kensaku = WW_Kensaku & "、" & m_curJoken.Key(2)
+                WW_Kensaku = WW_Kensaku & If(WW_Kensaku = "", "", "、") & m_curJoken.Key(2)
             End If
             If Not Trim(m_curJoken.Key(3)) = "" Then
-                WW_Kensaku = WW_Kensaku & "、" & m_curJoken.Key(3)
+                WW_Kensaku = WW_Kensaku & If(WW_Kensaku = "", "", "、") & m_curJoken.Key(3)
             End If
             m_prtJoken.AppendLine(WW_Kensaku & "順")
             Call Com08.SetExceDirectOut(Me, m_curJoken.JokenNm, Me.spdMain, m_prtJoken, THIS_FUNC_MSG_AREA)
