@@ -79,6 +79,11 @@ Partial Public Class CutDetailReportForm
             Dim sf As StackFrame = st.GetFrame(0)
             PO_ErrMsg = ex.Message & vbCrLf & vbCrLf _
                        & sf.GetMethod.ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
+        Finally
+            If m_frmSyori IsNot Nothing Then
+                m_frmSyori.Close()
+                m_frmSyori = Nothing
+            End If
         End Try
     End Function
 
