@@ -126,6 +126,7 @@ Public Module OrderLookup
 				' The flag is set before Close so the form can already see it while closing.
 				m_SansyoInfo.LetFormClose = True
 				m_SansyoForm.Close()
+				m_SansyoForm.Dispose()
 				m_SansyoForm = Nothing
 			End If
 
