@@ -47,12 +47,15 @@ Partial Public Class OrderSearchForm
                 End If
 
                 Dim oRange() As FarPoint.Win.Spread.Model.CellRange = spd1_Main.GetSelections
+                Dim lstAddedRows As New System.Collections.Generic.List(Of Integer)
                 For nRangeCount As Integer = 0 To oRange.Length - 1
                     With oRange(nRangeCount)
                         For nRowIdx As Integer = .Row To .Row + .RowCount - 1
                             ' The grid row index is used directly as the DataTable row index, so
                             ' grid rows must stay in table order. A row inside several overlapping
-                            ' ranges is added once per range.
+                            ' ranges is added only once.
+                            If lstAddedRows.Contains(nRowIdx) Then Continue For
+                            lstAddedRows.Add(nRowIdx)
                             OrderLookup.SetToStruct(m_ds.Tables(0).Rows(nRowIdx), gtypData)
                             OrderLookup.m_SansyoInfo.SelLst.Add(gtypData)
                         Next
@@ -284,8 +287,8 @@ Partial Public Class OrderSearchForm
                         SelectRowsAllOrNone(True)
                     Else
                         ' A fresh search starts at the first row. A refresh keeps the previous row
-                        ' unless none was recorded.
-                        If m_RefreshOnly_On_Knsk = False OrElse m_nSelectRowIdx < 0 Then
+                        ' unless none was recorded or it is past the last row.
+                        If m_RefreshOnly_On_Knsk = False OrElse m_nSelectRowIdx < 0 OrElse m_nSelectRowIdx >= .RowCount Then
                             m_nSelectRowIdx = 0
                         End If
                         .SetActiveCell(m_nSelectRowIdx, 0)
