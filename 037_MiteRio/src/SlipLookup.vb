@@ -486,7 +486,11 @@ ExitProgram:
     StrRtn &= "ORDER BY "
 
     '日付新しい順に表示
-    StrRtn &= " NSHA.DEN_YMD DESC, NSHA.DATA_NO DESC, NSHA.MNT_YMD DESC "
+    If PI_DataNo <> 0 Then
+      StrRtn &= " NSHA.MNT_YMD DESC, NSHA.DEN_YMD DESC, NSHA.DATA_NO DESC "
+    Else
+      StrRtn &= " NSHA.DEN_YMD DESC, NSHA.DATA_NO DESC, NSHA.MNT_YMD DESC "
+    End If
 
     Return StrRtn
   End Function
