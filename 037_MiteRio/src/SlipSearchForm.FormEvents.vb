@@ -358,7 +358,7 @@ EndRtn:
 
             Case Keys.F10
 
-                If btnDenpyo.Enabled Then
+                If btnDenpyo.Enabled AndAlso m_InitialCond.CanUseDenpyoHyouji = True Then
                     e.Handled = True
                     btnDenpyo.Focus()
                     Call DenpyoHyouji()
