@@ -529,7 +529,8 @@ Partial Public Class SlipSearchForm
 
                     strBuf.AppendLine(" ) AS SEARCH_SOUKO ON ")
                     strBuf.AppendLine(" SEARCH_SOUKO.DATA_NO=NSBL.DATA_NO AND  ")
-                    strBuf.AppendLine(" SEARCH_SOUKO.MEI_SEQ=NSBL.MEI_SEQ   ")
+                    strBuf.AppendLine(" SEARCH_SOUKO.MEI_SEQ=NSBL.MEI_SEQ AND  ")
+                    strBuf.AppendLine(" SEARCH_SOUKO.MNT_YMD=NSBL.MNT_YMD   ")
 
                 End If
 
