@@ -141,7 +141,7 @@ Partial Public Class SlipSearchForm
             nErrCode = FK01.FK01_FncEntry_PGID(C_NSKDSP_PGID, strInpManType, strInpMan, strErrMsg, False)
             If nErrCode <> 0 Then
                 If nErrCode > 0 Then
-                    m_sBgErrMsg = "他の端末で 『" & strInpMan & "』 が起動されているため、" & vbCrLf & _
+                    strErrMsg = "他の端末で 『" & strInpMan & "』 が起動されているため、" & vbCrLf & _
                         "この端末で 『入出庫参照』 を起動することはできません。"
                 End If
                 Return
