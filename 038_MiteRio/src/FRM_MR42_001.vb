@@ -647,7 +647,7 @@ Public Class FRM_MR42_001
             lblCounter.Text = String.Format("{0,3}", m_rowIdx + 1) + "/" + String.Format("{0,3}", m_dtMain.Rows.Count)
             ' A change row stores the state before the change, so the operator and time are read
             ' from the after-change row instead.
-            If CType(rowLast("LOG_FL"), MstDef.defLogFl) = MstDef.defLogFl.UpdBefore Then
+            If CType(rowLast("LOG_FL"), MstDef.defLogFl) = MstDef.defLogFl.UpdBefore AndAlso rowBefore IsNot Nothing Then
                 lblInpman.Text = rowBefore("INP_NM").ToString
                 ' The invariant culture keeps the slashes and colons literal whatever the user's
                 ' regional settings are.
