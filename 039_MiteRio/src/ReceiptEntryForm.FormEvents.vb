@@ -155,9 +155,9 @@ Partial Public Class ReceiptEntryForm
             End If
 
             m_fntBold = New Font(btnMoveFirst.Font, btnMoveFirst.Font.Style Or FontStyle.Bold)
-            ' Xor flips the bold bit instead of clearing it. This font is non-bold only when the
-            ' button's own font is already bold.
-            m_fntUnBold = New Font(btnMoveFirst.Font, btnMoveFirst.Font.Style Xor FontStyle.Bold)
+            ' The bold bit is cleared, so this font is non-bold whatever the button's own font
+            ' style is.
+            m_fntUnBold = New Font(btnMoveFirst.Font, btnMoveFirst.Font.Style And Not FontStyle.Bold)
 
             ' The fields are cleared first so nothing stale remains if the quick display finds no
             ' data.
