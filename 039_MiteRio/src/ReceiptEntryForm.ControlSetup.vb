@@ -671,6 +671,7 @@ EXITPROC:
                             .Retu = 14
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_JUR
+                            .ValueAsNewRow = 0@
 
 
                         Case SpreadFieldId.G_TANKA_KBN             '// 原単価区分
