@@ -358,7 +358,7 @@ Public Class FRM_DL31_001
                              )
 
             'メッセージ表示
-            If m_frmSyori IsNot Nothing Then
+            If m_frmSyori Is Nothing Then
                 m_frmSyori = New FRM_COM09_001(Me, True, New String() {"データ取得中", "データ表示中"})
                 m_frmSyori.SetBarValue(1, 0, 0)
             End If
