@@ -196,7 +196,7 @@ Public Class CLS_M09_HinInsatu
         SqlStr = ""
 
         SqlStr = "SELECT "
-        SqlStr += " HN.HIN_CD, HN.HIN_NM AS M52_HIN_NM, HN.HIN_NM2 AS M52_HIN_NM2, "
+        SqlStr += " HN.HIN_CD, IsNull(HN.HIN_NM, '') AS M52_HIN_NM, IsNull(HN.HIN_NM2, '') AS M52_HIN_NM2, "
 
         ' Both branches produce the same column aliases, so SetToStruct reads either table without
         ' knowing the mode.
