@@ -289,7 +289,9 @@ Partial Public Class FRM_LZ12_001
             '雛形シートは非表示
             spdMain.Sheets(0).Visible = False
             ' Selects the first sheet after the hidden template.
-            spdMain.ActiveSheetIndex = 1
+            If spdMain.Sheets.Count > 1 Then
+                spdMain.ActiveSheetIndex = 1
+            End If
 
             ' Reached only when the loop ends without Exit Try.
             WW_Ret = 0
