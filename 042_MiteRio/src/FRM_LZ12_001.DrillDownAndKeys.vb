@@ -472,6 +472,7 @@ Partial Public Class FRM_LZ12_001
         Finally
             If PO_ErrMsg <> "" Then
                 MessageBox.Show(PO_ErrMsg, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                PO_ErrMsg = ""
             End If
         End Try
     End Function
@@ -537,15 +538,18 @@ Partial Public Class FRM_LZ12_001
             ' The preview takes the title, a temp-file base path and the chosen printer. The
             ' document is fetched from the report by the same sheet name.
             Dim frmPreview As New FRM_COM01_Preview(C_XLS_SHEET_NM, gstrMyTmpDirNm & "\商品台帳", strPrinterNm)
-            frmPreview.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM))
+            Try
+                frmPreview.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM))
 
-            If chkPreview.Checked Then
-                '印刷プレビュー
-                frmPreview.ShowDialog(Me)
-            Else
-                frmPreview.PrintDirect()
-            End If
-            frmPreview.Dispose()
+                If chkPreview.Checked Then
+                    '印刷プレビュー
+                    frmPreview.ShowDialog(Me)
+                Else
+                    frmPreview.PrintDirect()
+                End If
+            Finally
+                frmPreview.Dispose()
+            End Try
             frmPreview = Nothing
 
 
@@ -619,7 +623,6 @@ Partial Public Class FRM_LZ12_001
             m_prtJoken.Append("鋼種: " & txtKousyuCd.Text & " " & lblKousyuNm.Text & " " &
                             "形状: " & txtKeijouCd.Text & " " & lblKeijouNm.Text & " ")
             m_prtJoken.AppendLine("LotNo: " & txtLotNo.Text & " を含む ")
-            m_prtJoken.AppendLine("長さ: " & txtSunpou1.Text & " ")
 
 
 
@@ -700,7 +703,6 @@ Partial Public Class FRM_LZ12_001
             m_prtJoken.Append("鋼種: " & txtKousyuCd.Text & " " & lblKousyuNm.Text & " ")
             m_prtJoken.Append("形状: " & txtKeijouCd.Text & " " & lblKeijouNm.Text & " ")
             m_prtJoken.Append("LotNo: " & txtLotNo.Text & " を含む ")
-            m_prtJoken.Append("長さ: " & txtSunpou1.Text & " ")
 
             ' Layout settings, set on every call before PrintData: data starts at row 9, covers 2
             ' rows from the start row, breaks the page every 63 rows, spans 19 columns and uses
