@@ -22,7 +22,12 @@ Public Class FRM_LZ12_002
             lblHinKbnNm5.Text = gstrHIN_KBN5
 
             '初期設定
-            If Me.InitControl(strMsg) < 0 Then Return
+            If Me.InitControl(strMsg) < 0 Then
+                ' InitControl has already shown the message.
+                strMsg = ""
+                Me.DialogResult = Windows.Forms.DialogResult.Abort
+                Return
+            End If
 
             Dim sDftPrinter As String = ""
             Dim sWinPrinter As String = ""
