@@ -994,10 +994,13 @@ Public Class LotLedgerForm
                 'エクセルファイル出力
                 Dim frmPrevew As FRM_COM01_Preview
                 frmPrevew = New FRM_COM01_Preview(C_XLS_SHEET_NM, strFilePath, "")
-                frmPrevew.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM))
-                frmPrevew.ExcelOutDirect()
+                Try
+                    frmPrevew.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM))
+                    frmPrevew.ExcelOutDirect()
 
-                frmPrevew.Dispose()
+                Finally
+                    frmPrevew.Dispose()
+                End Try
             End If
 
             '******************************************************************
@@ -1155,6 +1158,7 @@ Public Class LotLedgerForm
 
                             '会社コード(0ページ目の行を指定する)
                             .Cell("**会社コード", 0, 0).Value = gstrKaiCd
+                            .Cell("**会社略名", 0, 0).Value = gstrKaiRyk
                             .Cell("**作成日", 0, 0).Value = Format(Now, "yyyy/MM/dd") & "作成"
 
                             .Cell("**Hd_LOTNo", 0, 0).Value = txtLotNo.Text & "(" & lblLotRenban.Text & ")"
