@@ -261,9 +261,9 @@ Module LotQueries
                 With ds.Tables(0).Rows(iRow)
                     LotInfoRec.INOUT_YMD = .Item("INOUT_YMD")
                     LotInfoRec.DEN_BNR_CD = .Item("DEN_BNR_CD")
-                    LotInfoRec.DEN_BNR_NM = .Item("DEN_BNR_NM")
+                    LotInfoRec.DEN_BNR_NM = .Item("DEN_BNR_NM").ToString
                     LotInfoRec.DATA_NO = .Item("DATA_NO")
-                    LotInfoRec.DEN_NO = .Item("DEN_NO")
+                    LotInfoRec.DEN_NO = .Item("DEN_NO").ToString
                     LotInfoRec.LOT_NO = .Item("LOT_NO")
                     LotInfoRec.LOT_RENBAN = .Item("LOT_RENBAN")
                     LotInfoRec.HIN_CD = .Item("HIN_CD")
