@@ -379,10 +379,10 @@ Partial Public Class FRM_LU51_001
 
             End If
 
-            ' Columns 0 to 11 show order-side data keyed by column 0, and UriTiahi switches the
-            ' target from order entry to sales entry. Columns 12 and up belong to a cost row and
+            ' Columns 0 to 10 show order-side data keyed by column 0, and UriTiahi switches the
+            ' target from order entry to sales entry. Columns 11 and up belong to a cost row and
             ' go by its slip type.
-            If e.Column < 12 Then
+            If e.Column < 11 Then
                 If m_Joken.UriTiahi = True Then
                     If FK01_Kengen_CanSyokai(m_nKyokaKbn_Uri) = False Then
                         Exit Sub
