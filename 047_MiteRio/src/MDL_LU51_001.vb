@@ -602,11 +602,11 @@ Module MDL_LU51_001
             strSql.AppendLine("      END  ")
             strSql.AppendLine("      ELSE B.K_G_TANKA_KBN  ")
             strSql.AppendLine("      END AS G_TANKA_KBN,  ")
-            ' The unit price switches on K_TANKA and Z_TANKA rather than on the amounts, so it can
-            ' come from the other side. For example, K_KIN 0, Z_KIN 500 and K_TANKA 20 give the Z
-            ' quantities with TANKA 20.
-            strSql.AppendLine(" CASE B.K_TANKA WHEN 0 THEN ")
-            strSql.AppendLine("      CASE B.Z_TANKA WHEN 0  ")
+            ' The unit price switches on the amounts as well, so it comes from the same side as
+            ' the quantities. For example, K_KIN 0, Z_KIN 500 and K_TANKA 20 give the Z
+            ' quantities with Z_TANKA.
+            strSql.AppendLine(" CASE B.K_KIN WHEN 0 THEN ")
+            strSql.AppendLine("      CASE B.Z_KIN WHEN 0  ")
             strSql.AppendLine("      THEN B.K_TANKA  ")
             strSql.AppendLine("      ELSE B.Z_TANKA  ")
             strSql.AppendLine("      END  ")
@@ -837,21 +837,20 @@ Module MDL_LU51_001
                 'ワーク削除「完納日範囲外」
                 '---------------------------------------------
                 strSql.Length = 0
-                ' Rows whose completion date falls outside the range are removed. Where
-                ' MAX_URI_YMD is NULL the comparisons are not true, so this statement does not
-                ' delete those rows.
+                ' Rows whose completion date falls outside the range are removed. Rows with no
+                ' completion date in MAX_URI_YMD are removed as well.
                 strSql.AppendLine("DELETE FROM WLU51_GENKA_1 WHERE ")
 
                 ' With both bounds, a row goes when its date is below the start or above the end.
                 ' With one bound, only that side is tested.
                 If m_Joken.SumiYmdFr <> "" And m_Joken.SumiYmdTo <> "" Then
-                    strSql.AppendLine(" (MAX_URI_YMD < '" & m_Joken.SumiYmdFr.Replace("'", "''") & "' OR ")
+                    strSql.AppendLine(" (ISNULL(MAX_URI_YMD, '') = '' OR MAX_URI_YMD < '" & m_Joken.SumiYmdFr.Replace("'", "''") & "' OR ")
                     strSql.AppendLine(" MAX_URI_YMD > '" & m_Joken.SumiYmdTo.Replace("'", "''") & "') AND ")
                 Else
                     If m_Joken.SumiYmdFr <> "" Then
-                        strSql.AppendLine(" MAX_URI_YMD < '" & m_Joken.SumiYmdFr.Replace("'", "''") & "' AND ")
+                        strSql.AppendLine(" (ISNULL(MAX_URI_YMD, '') = '' OR MAX_URI_YMD < '" & m_Joken.SumiYmdFr.Replace("'", "''") & "') AND ")
                     Else
-                        strSql.AppendLine(" MAX_URI_YMD > '" & m_Joken.SumiYmdTo.Replace("'", "''") & "' AND ")
+                        strSql.AppendLine(" (ISNULL(MAX_URI_YMD, '') = '' OR MAX_URI_YMD > '" & m_Joken.SumiYmdTo.Replace("'", "''") & "') AND ")
                     End If
                 End If
 
