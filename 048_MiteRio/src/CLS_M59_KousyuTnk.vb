@@ -340,13 +340,14 @@ Public Class CLS_M59_KousyuTnk
         Try
             PO_ErrMsg = ""
 
-            ' Each check only sets PO_ErrMsg, and the read still runs. When several codes are
-            ' blank, the message left is from the last one checked, the price class. A Nothing
-            ' argument throws at Trim and ends in the Catch.
+            ' Each check sets PO_ErrMsg, and any message set ends the call with C_ERROR. When
+            ' several codes are blank, the message left is from the last one checked, the price
+            ' class. A Nothing argument throws at Trim and ends in the Catch.
             If PI_KousyuCd.Trim = "" Then PO_ErrMsg = "鋼種コードが指定されていません"
             If PI_KeijouCd.Trim = "" Then PO_ErrMsg = "形状コードが指定されていません"
             If PI_JigyouCd.Trim = "" Then PO_ErrMsg = "事業所コードが指定されていません"
             If PI_TankaKbn.Trim = "" Then PO_ErrMsg = "単価区分が指定されていません"
+            If PO_ErrMsg <> "" Then Exit Function
 
             ' This overwrites the shared search condition, so a later call that relies on m_Joken
             ' sees these values.
