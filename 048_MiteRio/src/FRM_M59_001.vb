@@ -905,6 +905,8 @@ Public Class FRM_M59_001
                                 ' The edited value is kept so the row can be found again after the
                                 ' sort moves it.
                                 Dim decToSunpou_2 As Decimal = CDec(.Cells(m_curRow, enmCol.ToSunpou_2).Value)
+                                Dim decKeySunpou_1 As Decimal = CDec(.Cells(m_curRow, enmCol.ToSunpou_1).Value)
+                                Dim decKeySunpou_4 As Decimal = CDec(.Cells(m_curRow, enmCol.ToSunpou_4).Value)
 
                                 ' Sorts whole rows by size 1, size 2 and length, all ascending, so
                                 ' the size bands stay in order.
@@ -921,11 +923,12 @@ Public Class FRM_M59_001
                                     Call SpdAddRow(False)
                                 End If
 
-                                ' The row is found again by value. The first row with an equal
-                                ' ToSunpou_2 wins, so with duplicate values the cursor may land on
-                                ' a different row.
+                                ' The row is found again by value, matching size 1, size 2 and
+                                ' length together.
                                 For iRow As Integer = 0 To Me.spdMeisai.ActiveSheet.RowCount - 1
-                                    If decToSunpou_2 = CDec(.Cells(iRow, enmCol.ToSunpou_2).Value) Then
+                                    If decToSunpou_2 = CDec(.Cells(iRow, enmCol.ToSunpou_2).Value) AndAlso
+                                        decKeySunpou_1 = CDec(.Cells(iRow, enmCol.ToSunpou_1).Value) AndAlso
+                                        decKeySunpou_4 = CDec(.Cells(iRow, enmCol.ToSunpou_4).Value) Then
                                         m_curRow = iRow
                                         Exit For
                                     End If
@@ -952,6 +955,8 @@ Public Class FRM_M59_001
                         Case enmCol.ToSunpou_4
                             'ToSunpou_4列の行を移動させるためにソート
                             Dim decToSunpou_4 As Decimal = CDec(.Cells(m_curRow, enmCol.ToSunpou_4).Value)
+                            Dim decKeySunpou_1 As Decimal = CDec(.Cells(m_curRow, enmCol.ToSunpou_1).Value)
+                            Dim decKeySunpou_2 As Decimal = CDec(.Cells(m_curRow, enmCol.ToSunpou_2).Value)
 
                             .SortRange(0, 0, .RowCount, .ColumnCount, True,
                                        New FarPoint.Win.Spread.SortInfo(enmCol.ToSunpou_1, True),
@@ -963,10 +968,12 @@ Public Class FRM_M59_001
                                 Call SpdAddRow(False)
                             End If
 
-                            ' As with size 2, the first row with an equal length becomes the
-                            ' current row.
+                            ' As with size 2, the row is found again by size 1, size 2 and
+                            ' length together.
                             For j As Integer = 0 To Me.spdMeisai.ActiveSheet.RowCount - 1
-                                If decToSunpou_4 = CDec(.Cells(j, enmCol.ToSunpou_4).Value) Then
+                                If decToSunpou_4 = CDec(.Cells(j, enmCol.ToSunpou_4).Value) AndAlso
+                                    decKeySunpou_1 = CDec(.Cells(j, enmCol.ToSunpou_1).Value) AndAlso
+                                    decKeySunpou_2 = CDec(.Cells(j, enmCol.ToSunpou_2).Value) Then
                                     m_curRow = j
                                     Exit For
                                 End If
@@ -1463,7 +1470,7 @@ Public Class FRM_M59_001
 
                                 Call HideEditor()
 
-                                Call ShowEditor(m_curRow, Me.spdMeisai.ActiveSheet.ColumnCount - 1)
+                                Call ShowEditor(m_curRow, enmCol.CutTanka)
 
                             End If
                         End If
@@ -1697,9 +1704,11 @@ Public Class FRM_M59_001
                         (New StackTrace).GetFrame(0).GetMethod().ReflectedType.ToString & vbCrLf & _
                         (New StackTrace).GetFrame(0).GetMethod().Name
         Finally
-            Enabled = True
-            Cursor = Cursors.Default
-            Ani_ProgressRev1.EndDsp()
+            If intNowRState <> 0 Then
+                Enabled = True
+                Cursor = Cursors.Default
+                Ani_ProgressRev1.EndDsp()
+            End If
 
             If strErrMsg <> "" Then
                 MessageBox.Show(strErrMsg, "鋼種形状寸法別単価登録", MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -1728,10 +1737,11 @@ Public Class FRM_M59_001
         Try
             With Me.spdMeisai.ActiveSheet
 
-                ' Stops at RowCount - 2 because the bottom row is the blank input row appended
-                ' after every load. That row is never checked, and it guarantees that iRow + 1
-                ' below always exists.
-                For iRow = 0 To Me.spdMeisai.ActiveSheet.RowCount - 2
+                ' The bottom row is the blank input row appended after every load. It is
+                ' checked only when it has been changed, and the iRow + 1 comparison below is
+                ' skipped for it.
+                For iRow = 0 To Me.spdMeisai.ActiveSheet.RowCount - 1
+                    If iRow = .RowCount - 1 AndAlso CInt(.Cells(iRow, enmCol.HenkoFlg).Value) <> 1 Then Exit For
                     If (Not CBool(.Cells(iRow, enmCol.DelBtn).Value)) Then
                         ' Only rows added on screen (Cnter -1) that are not marked for deletion
                         ' get the input and duplicate checks. Rows loaded from the database have
@@ -1774,7 +1784,7 @@ Public Class FRM_M59_001
                                 End If
                             Next iSyarouHukubyo
 
-                            If (CDec(.Cells(iRow + 1, enmCol.ToSunpou_1).Value) = CDec(.Cells(iRow, enmCol.ToSunpou_1).Value) AndAlso
+                            If iRow < .RowCount - 1 AndAlso (CDec(.Cells(iRow + 1, enmCol.ToSunpou_1).Value) = CDec(.Cells(iRow, enmCol.ToSunpou_1).Value) AndAlso
                             CDec(.Cells(iRow + 1, enmCol.ToSunpou_2).Value) = CDec(.Cells(iRow, enmCol.ToSunpou_2).Value) AndAlso
                             CDec(.Cells(iRow + 1, enmCol.ToSunpou_4).Value) = CDec(.Cells(iRow, enmCol.ToSunpou_4).Value)) Then
 
@@ -1814,9 +1824,8 @@ Public Class FRM_M59_001
                 If blnSaigoFl Then
                     If Not blnTourokuFl Then
                         strErrMsg = "最大寸法を登録してください"
-                        ' After the loop iRow equals RowCount - 1, so focus goes to the delete
-                        ' cell of the blank input row.
-                        iKey = iRow
+                        ' Focus goes to the delete cell of the bottom row.
+                        iKey = .RowCount - 1
                         jKey = enmCol.DelBtn
                         Exit Try
                     End If
@@ -1907,7 +1916,7 @@ Public Class FRM_M59_001
                     wkKousyuTnk.TO_SUNPOU_2 = CDec(.Cells(iKey, enmCol.ToSunpou_2).Value)
                     ' In weight mode the length is always saved as 999999.99, whatever the hidden
                     ' cell holds.
-                    If CStr(Me.cboTnkKbn.SelectedItem.Tag) = "P" Then
+                    If m_tankaKbn = "P" Then
                         wkKousyuTnk.TO_SUNPOU_4 = CDec(.Cells(iKey, enmCol.ToSunpou_4).Value)
                     Else
                         wkKousyuTnk.TO_SUNPOU_4 = 999999.99D
@@ -2109,8 +2118,8 @@ Public Class FRM_M59_001
             Me.Cursor = Cursors.WaitCursor
             Me.Ani_ProgressRev1.StartDsp()
 
-            ' FncErrCheck_Key re-enables the form in its Finally even on success, so the form is
-            ' usable again while the display worker runs.
+            ' FncErrCheck_Key re-enables the form only when a check fails, so the form stays
+            ' disabled while the display worker runs.
             If FncErrCheck_Key() <> 0 Then
                 Exit Sub
             End If
@@ -2166,7 +2175,7 @@ Public Class FRM_M59_001
             MDL_M59_Main.m_clsKousyuTnk.m_Joken.KousyuCd = m_kousyuCd
             MDL_M59_Main.m_clsKousyuTnk.m_Joken.KeijouCd = m_keijouCd
             MDL_M59_Main.m_clsKousyuTnk.m_Joken.TokskRankCd = m_TokskRankCd
-            MDL_M59_Main.m_clsKousyuTnk.m_Joken.TankaKbn = CStr(Me.cboTnkKbn.SelectedItem.Tag)
+            MDL_M59_Main.m_clsKousyuTnk.m_Joken.TankaKbn = m_tankaKbn
 
             intRtn = MDL_M59_Main.m_clsKousyuTnk.GetKousyuTnk(m_KousyuTnk, strErrMsg)
             Select Case intRtn
