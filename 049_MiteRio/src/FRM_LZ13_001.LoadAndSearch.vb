@@ -132,7 +132,7 @@ Partial Public Class FRM_LZ13_001
                 ' Index 0 is always the dimension order. The LOT number order is added only when
                 ' lots are required.
                 If gunyLOT_YOUHI = FKDef.genmLotYouhi.Need Then
-                    .AddList("倉庫別商品寸法LOTNo順", 0)
+                    .AddList("倉庫別商品寸法LOTNo順", 1)
                 End If
                 .SelectedIndex = 0
             End With
