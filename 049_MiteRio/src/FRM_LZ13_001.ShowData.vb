@@ -601,34 +601,33 @@ PROC_EXIT:
 
             '条件
             m_prtJoken1.Length = 0
-            ' Unlike the Excel header, the print header reads the current text boxes. Conditions
-            ' edited after the search are printed even though the data came from the earlier ones.
-            m_prtJoken1.Append(cboTyohyo.SelectedItem.Text & " ")
+            ' Like the Excel header, the print header reads the conditions used for the search.
+            m_prtJoken1.Append(cboTyohyo.Items(m_Joken.Tyohyo).Text & " ")
             m_prtJoken1.Append("日付: " & Com06_DayFmt(m_Joken.Kikan) & " ")
 
             m_prtJoken2.Length = 0
             If gunyUSE_SUNPOU_3 = 0 Then
                 ' Both appends go on one line, the From values ending in "～" followed by the To
                 ' values, giving a "from～to" layout.
-                m_prtJoken2.Append("商品ｺｰﾄﾞ: " & txtHinCdFr.Text & _
-                                 "寸法１：" & txtSunpou1_Fr.Text & _
-                                 "寸法２：" & txtSunpou2_Fr.Text & _
-                                 "長さ：" & txtSunpou4_Fr.Text & "～")
-                m_prtJoken2.Append("商品ｺｰﾄﾞ: " & txtHinCdTo.Text & _
-                                 "寸法１：" & txtSunpou1_To.Text & _
-                                 "寸法２：" & txtSunpou2_To.Text & _
-                                 "長さ：" & txtSunpou4_To.Text)
+                m_prtJoken2.Append("商品ｺｰﾄﾞ: " & m_Joken.HinCdFr & _
+                                 "寸法１：" & m_Joken.Sunpou1_Fr & _
+                                 "寸法２：" & m_Joken.Sunpou2_Fr & _
+                                 "長さ：" & m_Joken.Sunpou4_Fr & "～")
+                m_prtJoken2.Append("商品ｺｰﾄﾞ: " & m_Joken.HinCdTo & _
+                                 "寸法１：" & m_Joken.Sunpou1_To & _
+                                 "寸法２：" & m_Joken.Sunpou2_To & _
+                                 "長さ：" & m_Joken.Sunpou4_To)
             Else
-                m_prtJoken2.Append("商品ｺｰﾄﾞ: " & txtHinCdFr.Text & _
-                                 "寸法１：" & txtSunpou1_Fr.Text & _
-                                 "寸法２：" & txtSunpou2_Fr.Text & _
-                                 "寸法３：" & txtSunpou3_Fr.Text & _
-                                 "長さ：" & txtSunpou4_Fr.Text & "～")
-                m_prtJoken2.Append("商品ｺｰﾄﾞ: " & txtHinCdTo.Text & _
-                                 "寸法１：" & txtSunpou1_To.Text & _
-                                 "寸法２：" & txtSunpou2_To.Text & _
-                                 "寸法３：" & txtSunpou3_To.Text & _
-                                 "長さ：" & txtSunpou4_To.Text)
+                m_prtJoken2.Append("商品ｺｰﾄﾞ: " & m_Joken.HinCdFr & _
+                                 "寸法１：" & m_Joken.Sunpou1_Fr & _
+                                 "寸法２：" & m_Joken.Sunpou2_Fr & _
+                                 "寸法３：" & m_Joken.Sunpou3_Fr & _
+                                 "長さ：" & m_Joken.Sunpou4_Fr & "～")
+                m_prtJoken2.Append("商品ｺｰﾄﾞ: " & m_Joken.HinCdTo & _
+                                 "寸法１：" & m_Joken.Sunpou1_To & _
+                                 "寸法２：" & m_Joken.Sunpou2_To & _
+                                 "寸法３：" & m_Joken.Sunpou3_To & _
+                                 "長さ：" & m_Joken.Sunpou4_To)
             End If
 
             m_prtJoken3.Length = 0
