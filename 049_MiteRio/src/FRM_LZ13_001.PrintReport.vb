@@ -454,7 +454,7 @@ Partial Public Class FRM_LZ13_001
     ''' </summary>
     Private Sub txtSunpou1_Fr_Validated(sender As Object, e As EventArgs) Handles txtSunpou1_Fr.Validated
         '開始＞終了の場合は終了へ開始値を設定する
-        If txtSunpou1_To.Text < txtSunpou1_Fr.Text Then
+        If SunpouVal(txtSunpou1_To.Text) < SunpouVal(txtSunpou1_Fr.Text) Then
             txtSunpou1_To.Text = txtSunpou1_Fr.Text
             txtSunpou1_To.Text = txtSunpou1_Fr.Text
         End If
@@ -462,7 +462,7 @@ Partial Public Class FRM_LZ13_001
 
     Private Sub txtSunpou2_Fr_Validated(sender As Object, e As EventArgs) Handles txtSunpou2_Fr.Validated
         '開始＞終了の場合は終了へ開始値を設定する
-        If txtSunpou2_To.Text < txtSunpou2_Fr.Text Then
+        If SunpouVal(txtSunpou2_To.Text) < SunpouVal(txtSunpou2_Fr.Text) Then
             txtSunpou2_To.Text = txtSunpou2_Fr.Text
             txtSunpou2_To.Text = txtSunpou2_Fr.Text
         End If
@@ -470,7 +470,7 @@ Partial Public Class FRM_LZ13_001
 
     Private Sub txtSunpou3_Fr_Validated(sender As Object, e As EventArgs) Handles txtSunpou3_Fr.Validated
         '開始＞終了の場合は終了へ開始値を設定する
-        If txtSunpou3_To.Text < txtSunpou3_Fr.Text Then
+        If SunpouVal(txtSunpou3_To.Text) < SunpouVal(txtSunpou3_Fr.Text) Then
             txtSunpou3_To.Text = txtSunpou3_Fr.Text
             txtSunpou3_To.Text = txtSunpou3_Fr.Text
         End If
@@ -478,10 +478,17 @@ Partial Public Class FRM_LZ13_001
 
     Private Sub txtSunpou4_Fr_Validated(sender As Object, e As EventArgs) Handles txtSunpou4_Fr.Validated
         '開始＞終了の場合は終了へ開始値を設定する
-        If txtSunpou4_To.Text < txtSunpou4_Fr.Text Then
+        If SunpouVal(txtSunpou4_To.Text) < SunpouVal(txtSunpou4_Fr.Text) Then
             txtSunpou4_To.Text = txtSunpou4_Fr.Text
             txtSunpou4_To.Text = txtSunpou4_Fr.Text
         End If
     End Sub
+
+    ' Reads a dimension box as a number; blank or unreadable text counts as 0.
+    Private Function SunpouVal(ByVal PI_Text As String) As Decimal
+        Dim WW_Val As Decimal = 0
+        Decimal.TryParse(PI_Text, System.Globalization.NumberStyles.Number, System.Globalization.CultureInfo.CurrentCulture, WW_Val)
+        Return WW_Val
+    End Function
 
 End Class
