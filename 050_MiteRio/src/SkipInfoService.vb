@@ -197,7 +197,10 @@ Module SkipInfoService
             Next
 
             'コミット
-            gcnnMain.Commit()
+            If gcnnMain.Commit() <> Com01Def.Com01Err.Ok Then
+                PO_ErrMsg = "コミットに失敗しました。"
+                Exit Try
+            End If
             ' Cleared after Commit so Finally does not roll back committed work.
             needRollBack = False
 
