@@ -326,6 +326,7 @@ Partial Public Class FRM_LZ11_001
             End Try
 
             ' Every path re-enables the form, because it was disabled at the start of the search.
+            spdMain.Visible = True
             Me.Enabled = True
             Me.Cursor = Cursors.Default
 
