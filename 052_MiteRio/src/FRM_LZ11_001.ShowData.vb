@@ -65,6 +65,15 @@ Partial Public Class FRM_LZ11_001
             Else
                 nRow = m_dsGroup.Tables(0).Rows.Count - 1
             End If
+            ' The grand total goes on the sheet of the last group index that has detail rows.
+            Dim nLastRow As Integer = nRow
+            For k As Integer = nRow To 0 Step -1
+                nLastRow = k
+                Call GetZaikoGroup(k, DRow)
+                If DRow.Length > 0 Then
+                    Exit For
+                End If
+            Next
             For si As Integer = 0 To nRow
                 Call GetZaikoGroup(si, DRow)
                 If DRow.Length = 0 Then
@@ -198,9 +207,9 @@ Partial Public Class FRM_LZ11_001
                         .Cells(.RowCount - nPovotRows, 0, .RowCount - 1, .ColumnCount - 1).ForeColor = gcolorGokeiFore
                         nPovotRows = nPovotRows + 1
                     End If
-                    ' The grand total is added only on the sheet for the last group index. Gtotal
+                    ' The grand total is added only on the sheet for the last group index with rows. Gtotal
                     ' carries over across sheets, so that row sums the rows of every sheet.
-                    If si = nRow Then
+                    If si = nLastRow Then
                         Dim nGokeiRow As Integer = 0
                         .AddRows(.RowCount, 1)
                         nGokeiRow = .RowCount - 1
@@ -420,6 +429,9 @@ Partial Public Class FRM_LZ11_001
                 Exit Sub
             End If
 
+            If e.ColumnHeader Then
+                Exit Sub
+            End If
             '''' ダブルクリックした行の商品コードを取得
             hinCd = Trim(Me.spdMain.ActiveSheet.Cells(e.Row, 0).Text)
             ' Subtotal and grand-total rows write only column 1, so their empty product code ends
