@@ -165,17 +165,19 @@ Partial Public Class FRM_LZ11_001
             FK01_WriteOpeLog("印刷", "期間: " & txtKijunYmd.Text & ", 商品コード: " & txtHinCdFr.Text & " ～ " & txtHinCdTo.Text)
 
             Dim frmPrvw As New FRM_COM01_Preview("商品在庫一覧表", gstrMyTmpDirNm & "\商品在庫一覧表", PrintNm2)
+            Try
+                frmPrvw.SetDocument(XlsxReport1.GetDocument("商品在庫一覧表"))
 
-            frmPrvw.SetDocument(XlsxReport1.GetDocument("商品在庫一覧表"))
-
-            'プレビュー表示
-            If chkPreview.Checked Then
-                frmPrvw.ShowDialog(Me)
-            Else
-                frmPrvw.PrintDirect()
-            End If
-            frmPrvw.Dispose()
-            frmPrvw = Nothing
+                'プレビュー表示
+                If chkPreview.Checked Then
+                    frmPrvw.ShowDialog(Me)
+                Else
+                    frmPrvw.PrintDirect()
+                End If
+            Finally
+                frmPrvw.Dispose()
+                frmPrvw = Nothing
+            End Try
 
         Catch ex As Exception
             Dim st As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0) '0:現在のメソッド
