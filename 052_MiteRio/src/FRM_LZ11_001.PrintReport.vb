@@ -516,8 +516,10 @@ Prc_Exit:
                 ' A missing key falls back to the product layout.
                 m_Joken.Tyohyo = CInt(LW_Value)
                 'ロット運用がNOの場合、LOT追加をNOにもどす
-                If FK01.gunyLOT_YOUHI = 0 Then
-                    ' Without lot management the saved choice is always replaced by the product
+                If FK01.gunyLOT_YOUHI = 0 _
+                AndAlso m_Joken.Tyohyo <> TyohyoSyu.Hin _
+                AndAlso m_Joken.Tyohyo <> TyohyoSyu.Sunpou Then
+                    ' Without lot management a saved lot layout is replaced by the product
                     ' layout.
                     m_Joken.Tyohyo = TyohyoSyu.Hin
                 End If
