@@ -89,6 +89,7 @@ Module MDL_LZ11_001
             Me.HinBnrCd3 = ""
             Me.HinBnrCd4 = ""
             Me.HinBnrCd5 = ""
+            Me.HinBnrCd6 = ""
 
             Me.Jogai_ZanZero = False
 
