@@ -63,6 +63,8 @@ Public Class FRM_M66_001
     ''' </summary>
     Private m_curEditor As Control
     Private m_SpdMouseDownFlg As Boolean = False
+    ' True while the current cell's editor is hidden because the cell is scrolled out of view.
+    Private m_editorScrolledOut As Boolean = False
 
     Private m_mode As MyMode
 
@@ -472,7 +474,7 @@ Public Class FRM_M66_001
     End Sub
 
     Private Sub spdMeisai_LeftChange(sender As Object, e As LeftChangeEventArgs) Handles spdMeisai.LeftChange
-        If m_curEditor Is Nothing = False Then
+        If m_curEditor Is Nothing = False Or m_editorScrolledOut = True Then
             ' Frozen columns do not move when scrolling sideways, so only editors over scrolled
             ' columns need repositioning. The designer freezes 3 columns: DelBtn, HinCd and
             ' Sunpou_1.
@@ -487,7 +489,7 @@ Public Class FRM_M66_001
     End Sub
 
     Private Sub spdMeisai_TopChange(sender As Object, e As TopChangeEventArgs) Handles spdMeisai.TopChange
-        If m_curEditor Is Nothing = False Then
+        If m_curEditor Is Nothing = False Or m_editorScrolledOut = True Then
             If m_curRow >= spdMeisai.ActiveSheet.FrozenRowCount Then
                 ResizeEditor()
             End If
@@ -512,6 +514,7 @@ Public Class FRM_M66_001
             End If
 
             m_curEditor = Nothing
+            m_editorScrolledOut = False
             spdMeisai.ActiveSheet.SetActiveCell(PI_Row, PI_Col)
             spdMeisai.ShowActiveCell(VerticalPosition.Nearest, HorizontalPosition.Nearest)
 
@@ -575,6 +578,7 @@ Public Class FRM_M66_001
         ' to the cell. When the cell scrolls back in, the editor is shown again through the
         ' Nothing check below.
         If WK_Rect.Left <= 0 Or WK_Rect.Top <= 0 Then
+            If m_curEditor IsNot Nothing Then m_editorScrolledOut = True
             HideEditor(True)
             Exit Sub
         End If
@@ -1381,9 +1385,11 @@ Catch_Sonota:
 
         Finally
 
-            Me.Enabled = True
-            Me.Cursor = Cursors.Default
-            Ani_ProgressRev1.EndDsp()
+            If WK_ERR_STS <> 0 Then
+                Me.Enabled = True
+                Me.Cursor = Cursors.Default
+                Ani_ProgressRev1.EndDsp()
+            End If
 
             If WK_ERR_MSG <> "" Then
                 MessageBox.Show(WK_ERR_MSG, "構成品登録", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -1462,7 +1468,7 @@ Catch_Sonota:
                         For j = 0 To ii - 1
                             ' Each code is compared with every earlier row; the first repeat stops
                             ' the check.
-                            If .Cells(j, CInt(enmCol.HinCd)).Text = .Cells(ii, CInt(enmCol.HinCd)).Text Then
+                            If CBool(.Cells(j, CInt(enmCol.DelBtn)).Value) = False And .Cells(j, CInt(enmCol.HinCd)).Text = .Cells(ii, CInt(enmCol.HinCd)).Text Then
                                 WK_ERR_MSG = "構成品が重複しています"
                                 WK_ERR_ROW = ii
                                 WK_ERR_COL = CInt(enmCol.HinCd)
