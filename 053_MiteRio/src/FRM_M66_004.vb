@@ -47,6 +47,7 @@ Public Class FRM_M66_004
                             Exit Sub
                         Case Else
                             strMsg = "登録済完成品ｺｰﾄﾞの取得に失敗しました"
+                            btnOk.Enabled = False
 
                             Exit Sub
                     End Select
@@ -65,6 +66,7 @@ Public Class FRM_M66_004
                     Else
                         '漏れの場合
                         strMsg = "商品ｺｰﾄﾞの取得に失敗しました"
+                        btnOk.Enabled = False
                         Exit Sub
                     End If
 
@@ -98,7 +100,7 @@ Public Class FRM_M66_004
             Case Keys.F5
                 e.Handled = True 'ピピッを消す
 
-                btnOk_Click(Nothing, Nothing)
+                If btnOk.Enabled Then btnOk_Click(Nothing, Nothing)
         End Select
     End Sub
 
