@@ -755,8 +755,10 @@ Partial Public Class FRM_LU31_001
             Next
 
             ' The template sheet is hidden and the first customer sheet is shown.
-            Me.spdMain.Sheets(0).Visible = False
-            Me.spdMain.ActiveSheetIndex = 1
+            If Me.spdMain.Sheets.Count > 1 Then
+                Me.spdMain.Sheets(0).Visible = False
+                Me.spdMain.ActiveSheetIndex = 1
+            End If
 
             ShowData_T = 0
 
