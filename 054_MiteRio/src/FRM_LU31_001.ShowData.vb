@@ -347,7 +347,7 @@ ENDPROC:
                     m_denKei.UriZei -= CDec(PI_Row("URI_ZEI"))
                     m_denKei.UriZeikomi -= CDec(PI_Row("URI_ZEIOFF")) + CDec(PI_Row("URI_ZEI"))
                 End If
-                m_denKei.MiKesiKin -= CDec(PI_Row("KESI_TAISYO")) + CDec(PI_Row("KESI_KIN"))
+                m_denKei.MiKesiKin -= CDec(PI_Row("KESI_TAISYO")) - CDec(PI_Row("KESI_KIN"))
                 m_denKei.UriNykKin -= CDec(PI_Row("NYK_KIN"))
             End If
         Else
