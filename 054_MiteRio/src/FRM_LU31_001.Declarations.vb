@@ -311,6 +311,7 @@ Partial Public Class FRM_LU31_001
                     str_Sunpou &= " x "
                 End If
                 str_Sunpou &= Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(Str(CStr(PI_dr.Item("SUNPOU_4"))), 2)).TrimEnd(CChar("0")).TrimEnd(CChar("."))
+                arr_Tani(3) = CStr(PI_dr.Item("SUNPOU_4_TANI"))
                 str_Sunpou &= arr_Tani(3)
 
             End If
