@@ -1176,8 +1176,8 @@ Module MDL_LU31_001
         Dim Jisya As JisyaSyuturyoku ' 自社を印字
 
         ''' <summary>
-        ''' These defaults add no reconciliation or cash/credit filter. Jisya Nomi restricts output
-        ''' to customers with TOKSK_SYUBETU '1'.
+        ''' These defaults add no reconciliation or cash/credit filter. Jisya Ari adds no
+        ''' TOKSK_SYUBETU condition.
         ''' </summary>
         Sub Initialize()
 
@@ -1215,7 +1215,7 @@ Module MDL_LU31_001
             Bikou_Up = Bikou_Up_Hyo.Nounyusaki          ' 備考欄に表示 0=納入先 1=取引先
             GenkinUri = True        ' 現金売上を含める
             UrikakeUri = True       ' 掛売上を含める
-            Jisya = JisyaSyuturyoku.Nomi    '' 自社を印字
+            Jisya = JisyaSyuturyoku.Ari    '' 自社を印字
 
         End Sub
 
