@@ -402,7 +402,7 @@ Public Class FRM_DL03_001
 
 
             '処理中のメッセージを作成//////////////////////////////////////////////
-            If m_frmSyori IsNot Nothing Then
+            If m_frmSyori Is Nothing Then
                 m_frmSyori = New FRM_COM09_001(Me, True, New String() {"データ取得中", "データ表示中"})
                 m_frmSyori.SetBarValue(1, 0, 0)
             End If
@@ -452,6 +452,7 @@ Public Class FRM_DL03_001
 
             ' The first row starts selected, so F10 straight after a search prints that one row
             ' unless the selection is changed.
+            spdBody.ActiveSheet.ClearSelection()
             spdBody.ActiveSheet.AddSelection(0, 0, 1, 7)
 
             Me.Enabled = True
@@ -1142,6 +1143,7 @@ Public Class FRM_DL03_001
 #Region "全て選択処理"
     Private Sub btnAllChoose_Click(sender As Object, e As EventArgs) Handles btnAllChoose.Click
         '全選択
+        spdBody.ActiveSheet.ClearSelection()
         spdBody.ActiveSheet.AddSelection(0, 0, spdBody_Sheet1.Rows.Count, 7)
 
     End Sub
