@@ -240,8 +240,7 @@ Public Class FRM_DL61_001
 
                         chkPreview.Checked = wkPreview
 
-                        ' Closing raises FormClosing, which cancels this close if both 印字する行 boxes
-                        ' are off.
+                        ' Closing raises FormClosing, which skips the 印字する行 check in this mode.
                         Me.Close()
 
                     End If
@@ -285,11 +284,12 @@ Public Class FRM_DL61_001
     '--------------------------------------------------------------------------------
     Private Sub FRM_DL61_001_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
-        ' At least one 印字する行 box must be on. The close is cancelled, but the settings below are
-        ' still written.
-        If chkInjiLine_Zaiko.Checked = False And chkInjiLine_Kousei.Checked = False Then
+        ' At least one 印字する行 box must be on. The close is cancelled, and the settings below are
+        ' not written.
+        If Not m_sokuden AndAlso chkInjiLine_Zaiko.Checked = False And chkInjiLine_Kousei.Checked = False Then
             MessageBox.Show("印字する行はどちらか必ずチェックを付けてください", C_XLS_SHEET_NM_SEISANSIJI, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             e.Cancel = True
+            Exit Sub
         End If
 
         '終了ログ
@@ -1797,6 +1797,7 @@ Public Class FRM_DL61_001
     Private Sub btnAllChoose_Click(sender As Object, e As EventArgs) Handles btnAllChoose.Click
         ' Uses the same column span as the single-row selection; only the rows matter for
         ' printing.
+        spdBody.ActiveSheet.Models.Selection.ClearSelection()
         spdBody.ActiveSheet.AddSelection(0, 0, spdBody_Sheet1.Rows.Count, 8)
     End Sub
 
