@@ -131,7 +131,9 @@ Public Class ProductionPrintSettingsForm
 
             For I As Integer = 0 To 0
                 'プリンタの保存
-                Com05_IniSet(gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), m_iniKeyPrinterNm(I), m_cboPrinter(I).SelectedItem.Text)
+                If m_cboPrinter(I).SelectedItem IsNot Nothing Then
+                    Com05_IniSet(gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), m_iniKeyPrinterNm(I), m_cboPrinter(I).SelectedItem.Text)
+                End If
 
                 '印刷ONの保存
                 If m_chkInsatuOn(I).Checked Then
