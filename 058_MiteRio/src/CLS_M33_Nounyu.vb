@@ -876,7 +876,8 @@ Public Class CLS_M33_Nounyu
     ''' <param name="PI_DelCd">       削除する納入先CD</param>
     ''' <param name="PO_ErrMsg">      エラーメッセージ</param>
     ''' <returns>                     0 :       削除可
-    '''                               -255  :   使用中(削除不可)、例外エラー</returns>
+    '''                               15    :   使用中(削除不可)
+    '''                               -255  :   例外エラー</returns>
     Public Function FncDeleteCheck(ByVal PI_DelCd As String,
                                    ByRef PO_ErrMsg As String) As Integer
 
@@ -929,6 +930,7 @@ Public Class CLS_M33_Nounyu
                     Case Com01Def.Com01Err.Ok
                         '該当あり(使用されているので削除できない)
                         PO_ErrMsg = "この納入先は使用されているため削除できません(" & TblItmNm & "　納入先コード[" & PI_DelCd & "])"
+                        rtn = 15
                         Exit Try
                     ' Inv means no reference in this table. The DataSet is disposed before the
                     ' next one is created.
