@@ -1432,6 +1432,13 @@ Module MDL_C01_001
             PO_ErrMsg = ""
 
             StrSql.Length = 0
+            StrSql.AppendLine("DELETE FROM M63_SEQSK_ZAN WHERE KAISYA_CD = @KAISYA_CD")
+            If FK01.gcnnMain.RunSql(StrSql.ToString, Nothing, New SqlClient.SqlParameter() {New SqlClient.SqlParameter("@KAISYA_CD", m_NewKaisyaCd)}) <> 0 Then
+                PO_ErrMsg = "請求先残高登録マスタの削除に失敗しました"
+                Exit Try
+            End If
+
+            StrSql.Length = 0
             StrSql.AppendLine("INSERT INTO M63_SEQSK_ZAN( ")
             StrSql.AppendLine("KAISYA_CD, ")
             StrSql.AppendLine("SEQSK_CD, ")
@@ -1486,6 +1493,13 @@ Module MDL_C01_001
 
         Try
             PO_ErrMsg = ""
+
+            StrSql.Length = 0
+            StrSql.AppendLine("DELETE FROM M64_SIHSK_ZAN WHERE KAISYA_CD = @KAISYA_CD")
+            If FK01.gcnnMain.RunSql(StrSql.ToString, Nothing, New SqlClient.SqlParameter() {New SqlClient.SqlParameter("@KAISYA_CD", m_NewKaisyaCd)}) <> 0 Then
+                PO_ErrMsg = "支払先残高登録マスタの削除に失敗しました"
+                Exit Try
+            End If
 
             StrSql.Length = 0
             StrSql.AppendLine("INSERT INTO M64_SIHSK_ZAN( ")
@@ -1544,6 +1558,13 @@ Module MDL_C01_001
 
         Try
             PO_ErrMsg = ""
+
+            StrSql.Length = 0
+            StrSql.AppendLine("DELETE FROM M53_SOUKO_HIN WHERE KAISYA_CD = @KAISYA_CD")
+            If FK01.gcnnMain.RunSql(StrSql.ToString, Nothing, New SqlClient.SqlParameter() {New SqlClient.SqlParameter("@KAISYA_CD", m_NewKaisyaCd)}) <> 0 Then
+                PO_ErrMsg = "倉庫商品登録マスタの削除に失敗しました"
+                Exit Try
+            End If
 
             StrSql.Length = 0
             ' The warehouse and item codes, the SUNPOU_ columns and the _ZAI_SUR and _ZAI_JUR
