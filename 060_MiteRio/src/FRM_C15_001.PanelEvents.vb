@@ -86,7 +86,7 @@ Partial Public Class FRM_C15_001
             pnlKaikei.Visible = False
             RadioButton2.BackColor = gcolorButtonBack
             pnlHyoji.Visible = True
-            RadioButton3.BackColor = gcolorButtonBack
+            RadioButton3.BackColor = m_colorSelected
             Me.ActiveControl = spdHyoji
             lblSetumei.Visible = False
 
