@@ -72,9 +72,15 @@ Partial Public Class FRM_C15_001
             spdMain.Dock = DockStyle.Fill
             spdHyoji.Dock = DockStyle.Fill
             ' Each helper shows its own message and returns nonzero on failure. Exit Try then
-            ' skips the rest of construction while L_Msg stays empty.
-            If SetSpdDefine() <> 0 Then Exit Try
-            If SetSpdDefineSpdHyoji() <> 0 Then Exit Try
+            ' skips the rest of construction while L_Msg stays empty, so Abort is set here.
+            If SetSpdDefine() <> 0 Then
+                Me.DialogResult = Windows.Forms.DialogResult.Abort
+                Exit Try
+            End If
+            If SetSpdDefineSpdHyoji() <> 0 Then
+                Me.DialogResult = Windows.Forms.DialogResult.Abort
+                Exit Try
+            End If
 
             '2019/06/01 標準版：消費税を端数処理TAXコンのものに統一する対応　クラス生成
             m_clsKazei = New CLS_M01_Kazei(gcnnMain)
