@@ -37,8 +37,8 @@ Partial Public Class FRM_C15_001
 
             If TypeOf m_curEditor Is Ctl_GcColorCombo Then
             ElseIf TypeOf m_curEditor Is Ctl_GcColorNum Then
-                ' If CDec cannot convert the cell value, the exception skips positioning and Show
-                ' and is reported by the message box below.
+                ' If CDec cannot convert the cell value, the exception skips positioning and Show,
+                ' no editor is kept, and it is reported by the message box below.
                 CType(m_curEditor, Ctl_GcColorNum).Value = CDec(spdMain.ActiveSheet.Cells(PI_Row, PI_Col).Value)
             ElseIf TypeOf m_curEditor Is Ctl_GcColorDate Then
                 ' The date editor receives the cell text without slashes, so "yyyy/MM/dd" arrives
@@ -66,6 +66,7 @@ Partial Public Class FRM_C15_001
             Me.ActiveControl = m_curEditor
 
         Catch objException As System.Exception
+            m_curEditor = Nothing
             ' Frame 0 of a new StackTrace is this method, so the message names this method rather
             ' than the frame that threw.
             Dim objStackTrace As System.Diagnostics.StackTrace = New System.Diagnostics.StackTrace()
@@ -291,10 +292,12 @@ Partial Public Class FRM_C15_001
                 '更新前更新後共通
                 If TypeOf m_curEditor Is Ctl_GcColorCombo Then
                     Dim W_CBOEdit As Ctl_GcColorCombo = CType(m_curEditor, Ctl_GcColorCombo)
-                    .Cells(m_curRow, 3).Text = Trim(m_curEditor.Text)
-                    ' With no item selected, SelectedItem is Nothing; the exception is reported,
-                    ' and column 3 has already been updated while column 4 keeps its old value.
-                    .Cells(m_curRow, 4).Text = W_CBOEdit.SelectedItem.Tag
+                    ' With no item selected, SelectedItem is Nothing, and columns 3 and 4 both
+                    ' keep their old values.
+                    If W_CBOEdit.SelectedItem IsNot Nothing Then
+                        .Cells(m_curRow, 3).Text = Trim(m_curEditor.Text)
+                        .Cells(m_curRow, 4).Text = W_CBOEdit.SelectedItem.Tag
+                    End If
                 ElseIf TypeOf m_curEditor Is Ctl_GcColorDate Then
                     ' Column 3 gets the text formatted by Com06_DayFmt, and column 4 gets the
                     ' unformatted digits.
