@@ -264,7 +264,8 @@ Partial Public Class FRM_C15_001
             e.Result = -255
 
             Dim intRtn As Integer = -255
-            intRtn = KousinUnyo(strErrMsg)
+            ' KousinUnyo reads the grid and form controls, so it runs on the UI thread.
+            intRtn = CInt(Me.Invoke(New Func(Of Integer)(Function() KousinUnyo(strErrMsg))))
             '結果を保持
             e.Result = intRtn
 
