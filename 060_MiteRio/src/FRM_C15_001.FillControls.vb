@@ -124,12 +124,12 @@ Partial Public Class FRM_C15_001
             ' surrounding spaces is not treated as a change.
             If Trim(txtFAQ_VerNo.Text).Trim <> CStr(txtFAQ_VerNo.Tag).Trim Then
                 PO_KeyList.Add("FAQ_VerNo")
-                PO_ValList.Add(txtFAQ_VerNo.Text)
+                PO_ValList.Add(Trim(txtFAQ_VerNo.Text))
             End If
 
             If Trim(txtFAQ_UserId.Text).Trim <> CStr(txtFAQ_UserId.Tag).Trim Then
                 PO_KeyList.Add("FAQ_UserId")
-                PO_ValList.Add(txtFAQ_UserId.Text)
+                PO_ValList.Add(Trim(txtFAQ_UserId.Text))
             End If
 
             '正常終了
