@@ -271,6 +271,7 @@ Partial Public Class CLS_D21_Htu
             PO_HdStruct2.SIRSK_RM = PI_HdStruct1.SIRSK_RM
             PO_HdStruct2.TAN_RM = PI_HdStruct1.TAN_RM
             PO_HdStruct2.JIGYOU_RM = PI_HdStruct1.JIGYOU_RM
+            PO_HdStruct2.INPMAN_RM = PI_HdStruct1.INPMAN_RM
 
             PO_HdStruct2.Max_HMEI_SEQ = PI_HdStruct1.Max_HMEI_SEQ
 
