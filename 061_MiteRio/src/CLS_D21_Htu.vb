@@ -143,6 +143,10 @@ Partial Public Class CLS_D21_Htu
                 Exit Function
             End If
 
+            If dsTmp.Tables(0).Rows.Count = 0 Then
+                Return 0
+            End If
+
             With dsTmp.Tables(0)
                 ' The first group is seeded before the loop, so row 0 does not trigger an Add.
                 SetToStructHd(.Rows(0), g)
