@@ -315,7 +315,7 @@ Partial Public Class CLS_D31_Sir
             SbSQL.AppendLine("FROM D31_SIR_HD AS H  ")
             SbSQL.AppendLine("INNER JOIN D32_SIR_BD AS B ON ")
             SbSQL.AppendLine("B.DATA_NO = H.DATA_NO AND  ")
-            SbSQL.AppendLine("B.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' ")
+            SbSQL.AppendLine("B.KAISYA_CD = '" & Replace(PI_KaisyaCd, "'", "''") & "' ")
 
             SbSQL.AppendLine("WHERE  ")
             SbSQL.AppendLine("B.DATA_NO = " & PI_DataNo & " AND  ")
