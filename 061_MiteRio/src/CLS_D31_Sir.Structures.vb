@@ -642,9 +642,9 @@ Partial Public Class CLS_D31_Sir
                 ' Worked example: an ordered INSU of 10 with 4 received gives 10 - 4 = 6 > 0, so
                 ' 2. Receiving 10 or 12 gives 0 or -2, so 1. Lines with no receipt rows never
                 ' reach this CASE, because HNR only holds lines present in D23.
+                wSql.AppendLine("WHEN (D22.INSU - HNR.SIR_INSU) = D22.INSU  THEN " & 0 & " ")
                 wSql.AppendLine("WHEN (D22.INSU - HNR.SIR_INSU) > 0  THEN " & 2 & " ")
                 wSql.AppendLine("WHEN (D22.INSU - HNR.SIR_INSU) <= 0  THEN " & 1 & " ")
-                wSql.AppendLine("WHEN (D22.INSU - HNR.SIR_INSU) = D22.INSU  THEN " & 0 & " ")
                 wSql.AppendLine("END AS NYUUKA_FL ")
                 wSql.AppendLine("FROM ( ")
                 wSql.AppendLine("SELECT  ")
