@@ -107,7 +107,11 @@ Partial Public Class CLS_D31_Sir
                 WW_SQL.AppendLine(" SH.TRK_YMD <= '" & EscSqlLiteral(.Trk_Ymd_To) & "' AND ")
             End If
             If .DenkuCd <> "" Then
-                WW_SQL.AppendLine(" SB.DENKU_CD = " & .DenkuCd & " AND ")       '伝区は数字色必須パラメータ
+                If PI_GetHdOnly = False Then
+                    WW_SQL.AppendLine(" SB.DENKU_CD = " & .DenkuCd & " AND ")       '伝区は数字色必須パラメータ
+                Else
+                    WW_SQL.AppendLine(" EXISTS (SELECT 1 FROM D32_SIR_BD AS SB WHERE SB.DATA_NO = SH.DATA_NO AND SB.KAISYA_CD = SH.KAISYA_CD AND SB.DENKU_CD = " & .DenkuCd & ") AND ")
+                End If
             End If
             WW_SQL.AppendLine(" SH.KAISYA_CD = '" & gstrKaiCd & "' ")
             WW_SqlWhere = WW_SQL.ToString
