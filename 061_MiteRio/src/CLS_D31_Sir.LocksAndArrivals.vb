@@ -163,9 +163,9 @@ Partial Public Class CLS_D31_Sir
                 ' Tanka kubun "K" takes the end date from JUR_ENDS_DAY; every other value takes
                 ' SUR_ENDS_DAY.
                 If PI_EndTnk.TANKA_KBN = "K" Then
-                    PO_EndSDay = CStr(.Item("JUR_ENDS_DAY")).Trim
+                    PO_EndSDay = If(IsDBNull(.Item("JUR_ENDS_DAY")), "", CStr(.Item("JUR_ENDS_DAY")).Trim)
                 Else
-                    PO_EndSDay = CStr(.Item("SUR_ENDS_DAY")).Trim
+                    PO_EndSDay = If(IsDBNull(.Item("SUR_ENDS_DAY")), "", CStr(.Item("SUR_ENDS_DAY")).Trim)
                 End If
             End With
             Lock_M52_HIN = 0
