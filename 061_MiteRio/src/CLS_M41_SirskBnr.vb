@@ -786,6 +786,7 @@ Public Class CLS_M41_SirskBnr
                 If ComErr = 0 Then
                     PO_ErrMsg = "この仕入先分類は" & ChkTblNm & "で使用されているため削除できません"
                     PO_ErrMsg &= "(仕入先分類コード[" & PI_DelCd & "])"
+                    RtnInt = 15
                     Exit Try
                 ElseIf ComErr <> Com01Def.Com01Err.Inv Then 'Ok以外かつ、
                     'Invではない場合SELECT失敗
