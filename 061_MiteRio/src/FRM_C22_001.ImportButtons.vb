@@ -174,8 +174,9 @@ Partial Public Class FRM_C22_001
             Dim frmThisForm As Form = Me
             ' This form is passed to the next form's constructor. ShowDialog blocks here until
             ' that form closes.
-            Dim frmNextForm As New FRM_C22_004(frmThisForm)
-            frmNextForm.ShowDialog()
+            Using frmNextForm As New FRM_C22_004(frmThisForm)
+                frmNextForm.ShowDialog()
+            End Using
 
         Catch ex As Exception
             Dim objStackTrace As New System.Diagnostics.StackTrace()
