@@ -74,7 +74,7 @@ Public Class FRM_C22_002
             End Select
 
             '項目テーブルを元にSpreadに書き込み
-            SetKoumokuSpd(msg)
+            If SetKoumokuSpd(msg) < 0 Then Exit Sub
 
             msg = ""
 
@@ -337,7 +337,7 @@ Public Class FRM_C22_002
                 sht.Cells(sht.ActiveRowIndex, enmCol.KeyFl).Text = "False"
             Else
                 sht.ActiveCell.Text = ""
-                sht.Cells(sht.ActiveRowIndex, enmCol.KeyFl).Text = ""
+                sht.Cells(sht.ActiveRowIndex, enmCol.KeyFl).Text = "False"
             End If
 
         Catch ex As Exception
@@ -443,8 +443,10 @@ Public Class FRM_C22_002
             ' becomes row 2 and the old row 2 shifts to 3.
             AddRow = sht.ActiveRowIndex + 1
 
-            ' Rows are inserted only when the active row index lies inside the sheet.
-            If sht.ActiveRowIndex >= 0 And sht.ActiveRowIndex <= sht.RowCount - 1 Then
+            ' Rows are inserted when the active row index lies inside the sheet, or at row 0
+            ' when the sheet is empty.
+            If sht.RowCount = 0 Then AddRow = 0
+            If (sht.ActiveRowIndex >= 0 And sht.ActiveRowIndex <= sht.RowCount - 1) Or sht.RowCount = 0 Then
                 sht.AddRows(AddRow, 1)
                 sht.Cells(AddRow, enmCol.KoumokuNm).Text = ""
                 ' An empty Tag makes ErrCheck reject OK until an item is chosen for this row.
