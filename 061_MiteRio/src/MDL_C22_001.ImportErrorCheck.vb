@@ -374,12 +374,12 @@ Partial Module MDL_C22_001
                                                 ' Within the accepted codes, the product's expense
                                                 ' flag must also match the code. One code needs the
                                                 ' flag on; the rest need it off.
-                                                If g_HinLst(PO_newRow("HinLstIdx")).HinMst.SYOKEIHI_FL = genmShokeihiFl.Syokeihi Then
+                                                If CInt(PO_newRow("HinLstIdx")) <> -1 AndAlso g_HinLst(PO_newRow("HinLstIdx")).HinMst.SYOKEIHI_FL = genmShokeihiFl.Syokeihi Then
                                                     AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "諸経費以外伝区を指定した場合、商品ｺｰﾄﾞは、諸経費区分がﾁｪｯｸOFFのものを使用してください。")
                                                     PO_blnErrFlg = True
                                                 End If
                                             Case "014"
-                                                If g_HinLst(PO_newRow("HinLstIdx")).HinMst.SYOKEIHI_FL = genmShokeihiFl.Tujo Then
+                                                If CInt(PO_newRow("HinLstIdx")) <> -1 AndAlso g_HinLst(PO_newRow("HinLstIdx")).HinMst.SYOKEIHI_FL = genmShokeihiFl.Tujo Then
                                                     AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "諸経費伝区を指定した場合、商品ｺｰﾄﾞは、諸経費区分がﾁｪｯｸONのものを使用してください。")
                                                     PO_blnErrFlg = True
                                                 End If
@@ -400,12 +400,12 @@ Partial Module MDL_C22_001
                                     Case FKDef.genmGenKakeFl.Kake
                                         Select Case PO_newRow("DENKU_CD").ToString
                                             Case "110", "111", "112", "113", "190"
-                                                If g_HinLst(PO_newRow("HinLstIdx")).HinMst.SYOKEIHI_FL = genmShokeihiFl.Syokeihi Then
+                                                If CInt(PO_newRow("HinLstIdx")) <> -1 AndAlso g_HinLst(PO_newRow("HinLstIdx")).HinMst.SYOKEIHI_FL = genmShokeihiFl.Syokeihi Then
                                                     AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "諸経費以外伝区を指定した場合、商品ｺｰﾄﾞは、諸経費区分がﾁｪｯｸOFFのものを使用してください。")
                                                     PO_blnErrFlg = True
                                                 End If
                                             Case "114"
-                                                If g_HinLst(PO_newRow("HinLstIdx")).HinMst.SYOKEIHI_FL = genmShokeihiFl.Tujo Then
+                                                If CInt(PO_newRow("HinLstIdx")) <> -1 AndAlso g_HinLst(PO_newRow("HinLstIdx")).HinMst.SYOKEIHI_FL = genmShokeihiFl.Tujo Then
                                                     AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "諸経費伝区を指定した場合、商品ｺｰﾄﾞは、諸経費区分がﾁｪｯｸONのものを使用してください。")
                                                     PO_blnErrFlg = True
                                                 End If
