@@ -464,9 +464,9 @@ Partial Module MDL_C22_001
 			dSun4 = PI_Sunpou4
 			dHij = PI_Hijyu
 
-			' Only the JIS rounding mode computes anything here; under any other mode decRetValue
-			' stays 0, passes the range check and the method returns RTN_OK with a unit weight of
-			' 0.
+			' Only the JIS rounding mode computes a weight here; under any other mode a directly
+			' entered weight is kept, and for the other types decRetValue stays 0, passes the range
+			' check and the method returns RTN_OK with a unit weight of 0.
 			If gunyMARUME_KEI_HOU = genmMarumeKeiHou.Jis Then
 				'四捨五入処理(JIS丸め)
 
@@ -536,6 +536,12 @@ Partial Module MDL_C22_001
 					Case Else
 				End Select
 
+			Else
+				Select Case PI_JurKeiFl
+					Case genmJurKeiFl.JurSur, genmJurKeiFl.JurNagasaSur       '"6: 重量", "7: 重量長さ"
+						'重量は直入力
+						decRetValue = PO_TaniJur
+				End Select
 			End If
 
 			' Negative results count as overflow here, unlike the length, weight and cost checks,
