@@ -12,10 +12,10 @@ Partial Module MDL_C22_001
         Try
             PO_ErrMsg = ""   '変数初期化
 
-            ' Exit Try skips the success assignment. A string with a single quote after its first
-            ' character returns -255 with PO_ErrMsg left empty. An exception also returns -255,
+            ' Exit Try skips the success assignment. A string with a single quote at any
+            ' position returns -255 with PO_ErrMsg left empty. An exception also returns -255,
             ' but with a message.
-            If PI_chkstr.IndexOf("'") > 0 Then
+            If PI_chkstr.IndexOf("'") >= 0 Then
                 Exit Try
             End If
 
