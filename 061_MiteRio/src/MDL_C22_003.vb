@@ -657,13 +657,13 @@ Module MDL_C22_003
                                     AddToImpErrLst(m_ImpDataErrLst, 1, PO_sLineArray(0).ToString)
                                 End If
                                 AddToImpErrLst(m_ImpDataErrLst, CInt(sampleTable.Rows(k)("RowIdxInTxtFile")), PO_sLineArray(CInt(sampleTable.Rows(k)("RowIdxInTxtFile")) - 1).ToString)
-                                GoTo LoopEnd
                             End If
                         Next
                         If m_ImpDataErrLst.Count > 0 AndAlso _
                          m_joken.TorikomiErrType = enmTorikomiErrType.AllErr Then '全データエラーの設定の場合、これより以降の処理なし
                             GoTo LoopEnd
                         End If
+                        GoTo LoopEnd
                     End If
 
                     ' Only slips that passed every check reach the list that InsertJyuDataFromList
