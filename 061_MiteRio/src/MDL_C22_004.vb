@@ -651,9 +651,9 @@ Module MDL_C22_004
                                         End If
                                     End If
                                     AddToImpErrLst(m_ImpDataErrLst, CInt(dtlTaisyou.Rows(ins2)("RowIdxInTxtFile")), PO_sLineArray(CInt(dtlTaisyou.Rows(ins2)("RowIdxInTxtFile")) - 1).ToString())
-                                    GoTo NextRecord
                                 End If
                             Next
+                            GoTo NextRecord
                             If m_ImpDataErrLst.Count <> 0 AndAlso m_joken.TorikomiErrType = enmTorikomiErrType.AllErr Then GoTo NextRecord
                         End If
 
@@ -1721,7 +1721,7 @@ ExitTryHere:
                                                   Com06.FORMAT_DATE_TYPE.SLASH_YMD) & _
                                                   "の請求確定済みのため、登録できません。"
 
-                    Return C_ERR_NONE
+                    Return -100
 
                 End If
             End If
