@@ -634,6 +634,7 @@ Module MDL_C22_005
 
                     '行番号初期化
                     intRowNo = 1
+                    blnHtuError = False
                     Dim dr As DataRow()
                     Dim strSaveJuDen As String = dtSoto.Rows(i).Item("IMP_KEY").ToString
                     ' All rows of this order are collected again here. Lines are numbered from 1
@@ -954,6 +955,7 @@ NextLoop:
 
         Dim iRtn As Integer = -255
         Dim wrk_strDate As String = ""
+        Dim blnCalcErr As Boolean = False
 
         Try
             PO_ErrMsg = ""
@@ -1124,8 +1126,8 @@ NextLoop:
             If m_ChkKoumoku.blnTaniJur = True Then
                 PO_BdStruct.TANI_JUR = CDec(PO_ImpData.Item("TANI_JUR"))
             Else
-                ' A failed calculation is logged, but the line is still returned with 0. The extra
-                ' m_ImpErrLst entry is what makes DataImportHtu report -50.
+                ' A failed calculation is logged, and the line is returned with -50 so that its
+                ' order is skipped. The extra m_ImpErrLst entry is what makes DataImportHtu report -50.
                 If AutoCalc_TaniJur(PO_BdStruct.SUNPOU_1, _
                                     PO_BdStruct.SUNPOU_2, _
                                     PO_BdStruct.SUNPOU_3, _
@@ -1136,6 +1138,7 @@ NextLoop:
                                     PO_BdStruct.TANI_JUR, PO_ErrMsg) <> 0 Then
                     'エラーログ作成用に追加する
                     AddToImpErrLst(m_ImpErrLst, CInt(PO_ImpData.Item("RowIdxInTxtFile")), PO_ErrMsg)
+                    blnCalcErr = True
                 End If
             End If
             ' 入数
@@ -1150,6 +1153,7 @@ NextLoop:
                                         PO_ErrMsg) <> 0 Then
                     'エラーログ作成用に追加する
                     AddToImpErrLst(m_ImpErrLst, CInt(PO_ImpData.Item("RowIdxInTxtFile")), PO_ErrMsg)
+                    blnCalcErr = True
                 End If
             End If
             ' 重量
@@ -1164,6 +1168,7 @@ NextLoop:
                                 PO_BdStruct.JUR, PO_ErrMsg) <> 0 Then
                     'エラーログ作成用に追加する
                     AddToImpErrLst(m_ImpErrLst, CInt(PO_ImpData.Item("RowIdxInTxtFile")), PO_ErrMsg)
+                    blnCalcErr = True
                 End If
             End If
             ' 単価
@@ -1189,6 +1194,7 @@ NextLoop:
                                 PO_ErrMsg) <> 0 Then
                     'エラーログ作成用に追加する
                     AddToImpErrLst(m_ImpErrLst, CInt(PO_ImpData.Item("RowIdxInTxtFile")), PO_ErrMsg)
+                    blnCalcErr = True
                 End If
             End If
 
@@ -1202,6 +1208,7 @@ NextLoop:
                                 PO_ErrMsg) <> 0 Then
                 'エラーログ作成用に追加する
                 AddToImpErrLst(m_ImpErrLst, CInt(PO_ImpData.Item("RowIdxInTxtFile")), PO_ErrMsg)
+                blnCalcErr = True
             End If
 
             ' 一括消費税
@@ -1219,7 +1226,7 @@ NextLoop:
 
             PO_BdStruct.KousinSiji = CLS_D21_Htu.enmKouSiji.Add
 
-            iRtn = 0
+            iRtn = If(blnCalcErr, -50, 0)
 
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
