@@ -346,6 +346,7 @@ Module MDL_C22_006
                         DataImportSir = 10
 
                         'エラーログファイルを作成する
+                        m_ImpWrnLst.InsertRange(0, m_ImpErrLst)
                         If MDL_C22_001.MakeErrLogFile(m_ImpWrnLst, PI_ErrLogFullPath) <> 0 Then
                             PO_ErrMsg = "取込データに警告がありましたが、" & vbCrLf &
                             "エラーログを作成できませんでした。"
@@ -779,9 +780,9 @@ ContinueExec:
                                     End If
                                     AddToImpErrLst(m_ImpDataErrLst, dtSirImp.Rows(I)("RowIdxInTxtFile"),
                                                        PO_sLineArray(CInt(dtSirImp.Rows(I)("RowIdxInTxtFile")) - 1).ToString)
-                                    GoTo CONTINUE_FOR
                                 End If
                             Next
+                            GoTo CONTINUE_FOR
                             If m_ImpDataErrLst.Count <> 0 AndAlso
                                m_joken.TorikomiErrType = enmTorikomiErrType.AllErr Then
                                 GoTo CONTINUE_FOR
@@ -1680,6 +1681,8 @@ CONTINUE_FOR:
                                         objSirBd.ZEIOFF -= g_TotalByZeirit(I).HasuuZei
                                         objSirBd.ZEI += g_TotalByZeirit(I).HasuuZei
                                         objSirBd.IKKATUZEI = g_TotalByZeirit(I).IKKATUZEI
+                                        blnIsKakeAlreadySet = True
+                                        blnIsSyokeihiAlreadySet = True
                                         '=== 20170321 === UPDATE END
 
                                     End If
@@ -1726,9 +1729,10 @@ CONTINUE_FOR:
                                 '消費税行データを移し変え
                                 PO_HdStruct.Bd(C) = objSirBd
 
-                                ' For non-inclusive tax, scanning stops once both rounding targets
-                                ' have been set.
-                                If PO_HdStruct.TAX_PROC_FL <> FKDef.genmTaxProcFl.DenUti Then
+                                ' Scanning stops once both rounding targets have been set, except
+                                ' for inclusive-tax credit vouchers.
+                                If PO_HdStruct.TAX_PROC_FL <> FKDef.genmTaxProcFl.DenUti OrElse
+                                   PO_HdStruct.GENKAKE_FL <> FKDef.genmGenKakeFl.Kake Then
                                     If blnIsSyokeihiAlreadySet = True AndAlso
                                        blnIsKakeAlreadySet = True Then
                                         Exit For
