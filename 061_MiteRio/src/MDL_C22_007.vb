@@ -682,7 +682,6 @@ Module MDL_C22_007
                                         AddToImpErrLst(m_ImpDataErrLst, 1, PO_sLineArray(0).ToString)
                                     End If
                                     AddToImpErrLst(m_ImpDataErrLst, CInt(dt.Rows(j)("RowIdxInTxtFile")), PO_sLineArray(CInt(dt.Rows(j)("RowIdxInTxtFile")) - 1).ToString)
-                                    GoTo NEXT_ROW
                                 End If
                             Next
 
@@ -690,6 +689,8 @@ Module MDL_C22_007
                             If m_ImpDataErrLst.Count <> 0 AndAlso m_joken.TorikomiErrType = enmTorikomiErrType.AllErr Then
                                 GoTo NEXT_ROW
                             End If
+
+                            GoTo NEXT_ROW
 
                         End If
 
@@ -857,6 +858,8 @@ NEXT_ROW:
                     ' with a partial import.
                     If iRet <> 0 Then
                         AddToImpErrLst(m_ImpErrLst, CInt(PO_ImpData("RowIdxInTxtFile")), PO_ErrMsg)
+                        RtnVal = -50
+                        Exit Try
                     End If
 
                 Case "617", "618", "621"
@@ -876,6 +879,8 @@ NEXT_ROW:
                                            , PO_ErrMsg)
                     If iRet <> 0 Then
                         AddToImpErrLst(m_ImpErrLst, CInt(PO_ImpData("RowIdxInTxtFile")), PO_ErrMsg)
+                        RtnVal = -50
+                        Exit Try
                     End If
 
                 ' Any other code is untaxed, so ZEIOFF equals KIN. An amount of 1000 gives ZEIOFF
@@ -1092,8 +1097,8 @@ NEXT_ROW:
                                     ByRef PO_WrnMsg As String, _
                                     ByRef PO_ErrMsg As String) As Integer
 
-        ' Returns 0 both when the date is open and when it is already confirmed. The two cases
-        ' differ only in PO_WrnMsg.
+        ' Returns 0 when the date is open and -100 when it is already confirmed. In the latter
+        ' case PO_WrnMsg holds the message.
         Dim RtnVal As Integer = -255
         Dim SeiqKakuteiYmd As String        '請求確定締日
         Dim SimeYmd As String               '請求書の締日
@@ -1124,7 +1129,7 @@ NEXT_ROW:
                     PO_WrnMsg = "請求締日は" & SimeYmdSla & _
                                 "となりますが、" & Com06.ToYMDFormat(SeiqKakuteiYmd, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & _
                                 "の請求確定済みのため、登録できません。"
-                    RtnVal = 0
+                    RtnVal = -100
                     Exit Try
                 End If
             End If
