@@ -689,7 +689,6 @@ Module MDL_C22_008
                                     AddToImpErrLst(m_ImpDataErrLst,
                                             CInt(wImpDT.Rows(iCnt)("RowIdxInTxtFile")),
                                             PO_sLineArray(CInt(wImpDT.Rows(iCnt)("RowIdxInTxtFile")) - 1).ToString)
-                                    GoTo Cnt_Cnt_Up
                                 End If
                             Next
 
@@ -698,6 +697,7 @@ Module MDL_C22_008
                                 m_joken.TorikomiErrType = enmTorikomiErrType.AllErr Then
                                 GoTo Cnt_Cnt_Up
                             End If
+                            GoTo Cnt_Cnt_Up
                         End If
 
                         'エラーが無ければデータ作成
@@ -915,14 +915,18 @@ Cnt_Cnt_Up:
                         PO_BdStruct.KAZEI_CD,
                         PO_HdStruct.DEN_YMD)
 
-                    Call AutoCalc_LineZei(
+                    If AutoCalc_LineZei(
                         PO_BdStruct.KIN,
                         FKDef.genmTaxProcFl.DenUti,
                         g_SirskLst(CInt(PO_ImpData("SirskLstIdx"))).SirskMst.TAX_HSU_FL,
                         PO_BdStruct.ZEIRIT,
                         PO_BdStruct.ZEIOFF,
                         PO_BdStruct.ZEI,
-                        PO_ErrMsg)
+                        PO_ErrMsg) <> 0 Then
+                        Call AddToImpErrLst(m_ImpErrLst, CInt(PO_ImpData("RowIdxInTxtFile")), PO_ErrMsg)
+                        wFncRtn = -50
+                        Exit Try
+                    End If
 
                     If AutoCalc_LineZei(
                         PO_BdStruct.MIHA_KIN,
@@ -933,6 +937,8 @@ Cnt_Cnt_Up:
                         PO_BdStruct.MIHA_ZEI,
                         PO_ErrMsg) <> 0 Then
                         Call AddToImpErrLst(m_ImpErrLst, CInt(PO_ImpData("RowIdxInTxtFile")), PO_ErrMsg)
+                        wFncRtn = -50
+                        Exit Try
                     End If
 
                 Case "317", "318", "321"
@@ -952,14 +958,18 @@ Cnt_Cnt_Up:
                         PO_BdStruct.KAZEI_CD,
                         PO_HdStruct.DEN_YMD)
 
-                    Call AutoCalc_LineZei(
+                    If AutoCalc_LineZei(
                         PO_BdStruct.KIN,
                         FKDef.genmTaxProcFl.DenUti,
                         g_SirskLst(CInt(PO_ImpData("SirskLstIdx"))).SirskMst.TAX_HSU_FL,
                         PO_BdStruct.ZEIRIT,
                         PO_BdStruct.ZEIOFF,
                         PO_BdStruct.ZEI,
-                        PO_ErrMsg)
+                        PO_ErrMsg) <> 0 Then
+                        Call AddToImpErrLst(m_ImpErrLst, CInt(PO_ImpData("RowIdxInTxtFile")), PO_ErrMsg)
+                        wFncRtn = -50
+                        Exit Try
+                    End If
 
                     If AutoCalc_LineZei(
                         PO_BdStruct.MIHA_KIN,
@@ -970,6 +980,8 @@ Cnt_Cnt_Up:
                         PO_BdStruct.MIHA_ZEI,
                         PO_ErrMsg) <> 0 Then
                         Call AddToImpErrLst(m_ImpErrLst, CInt(PO_ImpData("RowIdxInTxtFile")), PO_ErrMsg)
+                        wFncRtn = -50
+                        Exit Try
                     End If
                 Case Else
                     PO_BdStruct.KAZEI_CD = ""                       '課税コード
