@@ -270,6 +270,10 @@ Partial Public Class OrderInputForm
                     m_ZaikoHikiateInfo_Denpyo(nZaikoHikiateInfo_Idx) = typZaikoHikiateInfo_Meisai
 
                 End If
+
+                If PI_RefreshTotal = True Then
+                    Call RefreshTotal(PI_FirstRow)
+                End If
             End With
 
         Catch ex As Exception
