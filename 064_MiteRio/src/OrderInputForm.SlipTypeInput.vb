@@ -26,7 +26,7 @@ Partial Public Class OrderInputForm
         Dim WW_SuryoB As Decimal = 0     '数量（在庫引当数量）格納用
         Dim WW_TankaKbn As String = ""     '単価区分格納用
         Dim WW_Tanka As Decimal = 0     '単価（貸方）格納用
-        ' The debit price is read and passed on as text, not as a Decimal.
+        ' The debit price is read as text, not as a Decimal.
         Dim WW_Tanka3 As String = ""     '単価（借方）格納用
         Dim WW_TankaB As Decimal = 0     '単価（在庫引当単価）格納用
         Dim WW_Uchi_Zei_Kbn As FKDef.genmJurKeiFl = FKDef.genmJurKeiFl.NotNeed
@@ -264,7 +264,7 @@ Partial Public Class OrderInputForm
                 SpdInput_On_Genka(PI_FirstRow, False)
 
                 '金額の計算
-                AutoCalc_Kin(WW_Tanka3, WW_Suryo, WW_Suryo3, WW_TankaB, m_Toksk.KNG_HSU_FL, WW_KEISAN_KIN)
+                AutoCalc_Kin(WW_TankaKbn, WW_Suryo, WW_Suryo3, WW_TankaB, m_Toksk.KNG_HSU_FL, WW_KEISAN_KIN)
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(35).Dan, .Fld(35).Retu, WW_KEISAN_KIN)
                 '金額の再計算
                 SpdInput_On_Kin(PI_FirstRow, False)
