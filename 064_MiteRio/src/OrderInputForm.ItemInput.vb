@@ -118,7 +118,7 @@ Partial Public Class OrderInputForm
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.TANI_JUR).Dan, .Fld(SpreadFieldId.TANI_JUR).Retu, PI_HinStruct.TANI_JUR)
 
                 '重量　数量（符号は付かない）×単位重量
-                AutoCalc_Jur(PI_HinStruct.JUR_KEI_FL, WW_TaniJur, PI_HinStruct.SUNPOU_4, WW_Ryou, PI_HinStruct.JUR_HSU_FL, WW_Jur)
+                AutoCalc_Jur(PI_HinStruct.JUR_KEI_FL, PI_HinStruct.TANI_JUR, PI_HinStruct.SUNPOU_4, WW_Ryou, PI_HinStruct.JUR_HSU_FL, WW_Jur)
 
 
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpreadFieldId.JUR).Dan, .Fld(SpreadFieldId.JUR).Retu, WW_Jur)
