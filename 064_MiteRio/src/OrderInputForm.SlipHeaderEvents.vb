@@ -651,7 +651,7 @@ Partial Public Class OrderInputForm
 
                     e.Handled = True
 
-                    Dim frm As New FRM_D06_005(m_Target.TAX_PROC_FL)
+                    Using frm As New FRM_D06_005(m_Target.TAX_PROC_FL)
 
                     If frm.ShowDialog(Me) = DialogResult.OK Then
                         ' The total is reset, then rebuilt from every tax-rate row. Example:
@@ -667,6 +667,7 @@ Partial Public Class OrderInputForm
                         Call Me.txtZeiSum_Validating(Nothing, Nothing)
                         ChangeKosinBtnStateToCanUse()       '更新可能とする
                     End If
+                    End Using
                 Case Keys.Enter
                     e.Handled = True
                     Com09.SetFocusToNextControl(Me, CType(sender, Control), Not e.Shift, CType(sender, Control).TabStop, True)
