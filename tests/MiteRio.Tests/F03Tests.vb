@@ -96,6 +96,19 @@ Public Class F03Tests
     End Sub
 
     <Fact>
+    Public Sub Blank_count_is_taken_as_zero()
+        Dim cnt As New MDL_F03_Main.gtypSyoriCnt, msg As String = ""
+        Dim ret As Integer = Import({
+            "Z03" & vbTab & "TF03B" & vbTab & "" & vbTab & "" & vbTab & "" & vbTab & "" & vbTab & "" & vbTab & "" & vbTab & "" & vbTab & "40" & vbTab & "K" & vbTab & "30"}, cnt, msg)
+        Assert.True(ret = 0, ret & " " & msg)
+        Dim bd As DataTable = Query("SELECT B.INSU, B.KIN FROM D42_NYUSYU_BD B INNER JOIN D41_NYUSYU_HD H " &
+                                    "ON H.KAISYA_CD = B.KAISYA_CD AND H.DATA_NO = B.DATA_NO WHERE H.KAISYA_CD = '0001' AND H.NYUSOUKO_CD = 'Z03'")
+        Assert.Equal(1, bd.Rows.Count)
+        Assert.Equal(0D, CDec(bd.Rows(0)("INSU")))
+        Assert.Equal(1200D, CDec(bd.Rows(0)("KIN")))
+    End Sub
+
+    <Fact>
     Public Sub Lot_item_without_lot_no_is_refused()
         Dim cnt As New MDL_F03_Main.gtypSyoriCnt, msg As String = ""
         Dim ret As Integer = Import({
