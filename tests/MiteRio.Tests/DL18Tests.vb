@@ -138,6 +138,26 @@ Public Class DL18Tests
     End Sub
 
     <Fact>
+    Public Sub Taxable_total_is_printed_once_without_the_tax_rate_breakdown()
+        MDL_DL18_Main.m_Joken.SimeYmd = C_SIME
+        MDL_DL18_Main.m_Joken.HakkoKbn = MDL_FK26_SEIQ.enmFk26HakkoKbn.All
+        Using frm As New FRM_DL18_001
+            Search(frm, frm.rdoHakkoAll)
+            MDL_DL18_Main.m_Joken.injiUriGokei = True          '課税対象額を印字、消費税区分記載なし
+            SelectForPrint("TDL18A")
+            Directory.CreateDirectory(m_tmpDir)
+            frm.XlsxReport1.TemporaryPath = m_tmpDir
+            GetType(FRM_DL18_001).GetField("m_nowDocNm", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(frm, "請求書")
+            Dim args As Object() = {"", ""}
+            Assert.Equal(0, CInt(GetType(FRM_DL18_001).GetMethod("PrintData", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, args)))
+        End Using
+        Using pkg As New OfficeOpenXml.ExcelPackage(New FileInfo(Path.Combine(m_tmpDir, "請求書.xlsx")))
+            Dim cells = pkg.Workbook.Worksheets.SelectMany(Function(ws) ws.Cells.Where(Function(c) c.Value IsNot Nothing).Select(Function(c) c.Text)).ToList()
+            Assert.Equal(1, cells.Where(Function(c) c = "税抜売上額").Count())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Printing_marks_only_the_printed_customer_issued_and_unissued_search_drops_it()
         MDL_DL18_Main.m_Joken.SimeYmd = C_SIME
         Using frm As New FRM_DL18_001
