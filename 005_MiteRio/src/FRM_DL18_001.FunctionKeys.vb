@@ -171,6 +171,7 @@ Partial Public Class FRM_DL18_001
         ' names, and an empty name skips that document.
         Dim prtnm() As String = {"", ""}
         Dim docNames() As String = {C_XLS_SHEET_NM_SEI, "請求書 控"}
+        Dim frmP As FRM_COM01_Preview = Nothing
 
         Try
             Dim arr() As CellRange = spdBody_Sheet1.GetSelections()
@@ -236,7 +237,7 @@ Partial Public Class FRM_DL18_001
                     End If
 
                     'プレビュー画面の表示（一覧を閉じる）
-                    Dim frmP As New FRM_COM01_Preview(m_nowDocNm, gstrMyTmpDirNm & "\" & m_nowDocNm, prtnm(iDoc))
+                    frmP = New FRM_COM01_Preview(m_nowDocNm, gstrMyTmpDirNm & "\" & m_nowDocNm, prtnm(iDoc))
                     frmP.SetDocument(XlsxReport1.GetDocument(m_nowDocNm))
                     If chkPreview.Checked Then
                         frmP.ShowDialog(Me)
@@ -264,6 +265,10 @@ Partial Public Class FRM_DL18_001
             ' left pointing at the invoice printer.
             FK01_SetDefaultPrinter(gstrDefaultPrinterNm)     '元の規定のプリンタに戻す
             Try
+                If frmP IsNot Nothing Then
+                    frmP.Dispose()
+                    frmP = Nothing
+                End If
                 FK01_FncToTopGamen(Me.Handle, "")
                 If m_frmSyori IsNot Nothing Then
                     m_frmSyori.Close()
