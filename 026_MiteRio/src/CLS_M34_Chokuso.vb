@@ -902,7 +902,7 @@ ExitTry:    '処理終了
             '使用されているかのチェックをする
             intRet = FncDeleteCheck(PI_Cd, PO_ErrMsg)
             ' The usage check runs before any transaction is begun, so a failure here has nothing
-            ' to roll back. When the code is still referenced, FncDeleteCheck returns -255 with
+            ' to roll back. When the code is still referenced, FncDeleteCheck returns 15 with
             ' its message already set.
             If intRet < 0 Then
                 GoTo ExitTry
@@ -1081,8 +1081,8 @@ ExitTry:    '処理終了
 
     ''' <summary>
     ''' Returns 0 only when neither D21_HTU_HD nor D31_SIR_HD has a row with this CHOKUSO_CD for the
-    ''' current company. If any row is found, or a query fails, it returns -255 with the table named
-    ''' in PO_ErrMsg.
+    ''' current company. If any row is found it returns 15, and if a query fails -255, with the table
+    ''' named in PO_ErrMsg.
     ''' </summary>
     Public Function FncDeleteCheck(ByVal PI_DelCd As String,
               ByRef PO_ErrMsg As String) As Integer
@@ -1136,6 +1136,7 @@ ExitTry:    '処理終了
                     Case Com01Def.Com01Err.Ok
                         PO_ErrMsg = "この直送先は使用されているため削除できません" &
                                        "(" & strTableName & "　直送先コード[" & PI_DelCd & "])"
+                        FncDeleteCheck = 15
                         Exit Function
 
                     Case Com01Def.Com01Err.Inv
