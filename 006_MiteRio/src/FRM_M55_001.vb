@@ -407,7 +407,7 @@ Public Class FRM_M55_001
     '''   上変更時処理(スプレッド)
     ''' </summary>
     Private Sub spdMeisai_TopChange(sender As Object, e As FarPoint.Win.Spread.TopChangeEventArgs) Handles spdMeisai.TopChange
-        If Not m_curEditor Is Nothing Then
+        If m_kengenUpd Then
             ' Same rule for rows: an editor on a frozen row stays where it is.
             If m_curRow >= spdMeisai.ActiveSheet.FrozenRowCount Then
                 ResizeEditor()
