@@ -333,9 +333,7 @@ Partial Public Class FRM_M58_001
                         e.Handled = True
                         HideEditor(PI_spd, Nothing, True)
                         intRow = m_curRow
-                        ' End jumps to the last column index without checking whether it is
-                        ' visible.
-                        intCol = PI_spd.ActiveSheet.ColumnCount - 1
+                        intCol = C_COL_HJ_JU_TNK_DEC
                         ShowEditor(intRow, intCol, PI_spd)
                     End If
 
