@@ -1240,7 +1240,7 @@ btnF9.Enter, btnF10.Enter, btnF11.Enter, btnF12.Enter
                         HideEditor()
 
                         rowPos = m_curRow
-                        colPos = spdMeisai.ActiveSheet.ColumnCount - 1
+                        colPos = enmCol.UriTnkNuki
 
                         ShowEditor(rowPos, colPos)
 
