@@ -1077,10 +1077,11 @@ Public Class CLS_M24_Koza
                 Err_Com01 = m_Com01.ExecuteAdapter(strSql, dsCheck, "")
                 Select Case Err_Com01
                     ' Ok means at least one row references the account, so deletion is refused
-                    ' with a negative result and PO_ErrMsg set. Inv means no reference in this
+                    ' with 15 and PO_ErrMsg set. Inv means no reference in this
                     ' table, and the loop moves on to the next one.
                     Case Com01Def.Com01Err.Ok
                         PO_ErrMsg = "この口座は" & strName & "で使用されているため削除できません(口座コード[" & PI_DelCd & "])"
+                        FncDeleteCheck = 15
                         Exit Try
                     Case Is <> Com01Def.Com01Err.Inv
                         PO_ErrMsg = strName & "での使用チェックに失敗しました(口座コード[" & PI_DelCd & "])"
