@@ -1,3 +1,5 @@
+Imports System.Reflection
+Imports System.Windows.Forms
 Imports Xunit
 
 ''' <summary>
@@ -134,6 +136,80 @@ Public Class M58Tests
         Assert.Equal(4, CInt(tbl.Rows(3)("TABLE_FL")))
         Assert.Equal(3000D, CDec(tbl.Rows(3)("TO_SUNPOU")))
         Assert.Equal("単価割増", CStr(tbl.Rows(3)("JUR_WARI_FL_NM")))
+    End Sub
+
+    ''' <summary>F5 更新と同じ: 寸法１は変更なし、寸法２は新しい寸法と既にある寸法の追加。２行目の失敗で全体を戻し、失敗を返す</summary>
+    <Fact>
+    Public Sub A_failed_row_after_an_unchanged_sheet_rolls_the_save_back()
+        Dim l1 As List(Of CLS_M58_ExtraTnk.gtypExtraTnk) = Nothing, l2 As List(Of CLS_M58_ExtraTnk.gtypExtraTnk) = Nothing, l4 As List(Of CLS_M58_ExtraTnk.gtypExtraTnk) = Nothing
+        AddRows()
+        Dim add As CLS_M58_ExtraTnk.gtypExtraTnk = Rec(20D, 1D, 1D, FKDef.genmWariKbn.Tanka)
+        add.KousinSiji = MstDef.defKousin.Add
+        Dim dup As CLS_M58_ExtraTnk.gtypExtraTnk = Rec(999999.99D, 1D, 1D, FKDef.genmWariKbn.Tanka)
+        dup.KousinSiji = MstDef.defKousin.Add
+        Using f As New FRM_M58_001()
+            Dim args() As Object = {New List(Of CLS_M58_ExtraTnk.gtypExtraTnk), New List(Of CLS_M58_ExtraTnk.gtypExtraTnk) From {add, dup},
+                                    New List(Of CLS_M58_ExtraTnk.gtypExtraTnk), ""}
+            Dim ret As Integer = CInt(f.GetType().GetMethod("SurExtraTnkWriteList", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, args))
+            Assert.NotEqual(0, ret)
+            Assert.NotEqual("", CStr(args(3)))
+        End Using
+        Read(l1, l2, l4)
+        Assert.Single(l2)
+        Assert.Equal(999999.99D, l2(0).TO_SUNPOU)
+    End Sub
+
+    ''' <summary>画面で: 鋼種を表示し、寸法１の１行目の員数単価のセルをクリックして打ち直し F5 で更新。重量の区分(掛率)は表示したときのまま残る</summary>
+    <Fact>
+    Public Sub Form_saves_a_changed_price_and_keeps_the_weight_kind_shown_on_the_sheet()
+        Dim l1 As List(Of CLS_M58_ExtraTnk.gtypExtraTnk) = Nothing, l2 As List(Of CLS_M58_ExtraTnk.gtypExtraTnk) = Nothing, l4 As List(Of CLS_M58_ExtraTnk.gtypExtraTnk) = Nothing
+        Dim msg As String = ""
+        Dim old As String() = {FK01.gstrPgID, FK01.gstrMyPgIniFullPath}
+        Dim oldKyoka As Integer = FK01.glngKyokaKbn
+        AddRows()
+        FK01.gcnnMain.RunSql("INSERT INTO M57_HIN_BNR_TNK (KAISYA_CD, KOUSYU_CD, SUR_URI_TNK_NUKI, JUR_URI_TNK_NUKI, INPMAN, CNTER) VALUES ('0001', '" & C_CD & "', 100, 200, '9999', 0)")
+        Assert.True(FK01.FK01_GetUnyoInfoComm(msg) = 0, msg)
+        FK01.gstrPgID = "M58"
+        FK01.glngKyokaKbn = FK01.GC_KENGEN_MASK_ALL
+        FK01.gstrMyPgIniFullPath = IO.Path.Combine(ProgramRunner.RootDir, "Temp", "M58Test.ini")
+        Try
+            Using f As New FRM_M58_001()
+                f.Show()
+                WaitIdle(f)
+                f.txtKousuCd.Text = C_CD
+                f.btnKakutei.PerformClick()
+                WaitIdle(f)
+                Assert.True(f.radJurWariFl_S1_WARI.Checked)
+                Dim rc As Drawing.Rectangle = f.spdMeisai_S1.GetCellRectangle(0, 0, 0, CInt(FRM_M58_001.enmCol.SurDec))
+                Dim e As New MouseEventArgs(MouseButtons.Left, 1, rc.X + rc.Width \ 2, rc.Y + rc.Height \ 2, 0)
+                For Each name As String In {"OnMouseDown", "OnMouseUp"}
+                    GetType(Control).GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f.spdMeisai_S1, {e})
+                Next
+                Application.DoEvents()
+                Assert.True(f.txtItiranNum_1.Visible)
+                f.txtItiranNum_1.Value = 7D
+                f.btnF5.PerformClick()
+                WaitIdle(f)
+            End Using
+        Finally
+            FK01.gcnnMain.RunSql("DELETE FROM M57_HIN_BNR_TNK WHERE KAISYA_CD = '0001' AND KOUSYU_CD = '" & C_CD & "'")
+            FK01.gstrPgID = old(0)
+            FK01.gstrMyPgIniFullPath = old(1)
+            FK01.glngKyokaKbn = oldKyoka
+        End Try
+        Read(l1, l2, l4)
+        Assert.Equal(7D, l1(0).SUR_DEC)
+        Assert.Equal(FKDef.genmWariKbn.Ritu, l1(0).JUR_WARI_FL)
+    End Sub
+
+    ''' <summary>表示・更新(バックグラウンド)が終わって画面が使えるようになるまで待つ</summary>
+    Private Shared Sub WaitIdle(ByVal f As FRM_M58_001)
+        Dim limit As DateTime = Now.AddSeconds(30)
+        Do
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop While (f.bgWorkerHyoji.IsBusy OrElse f.bgWorkerKousin.IsBusy OrElse Not f.Enabled) AndAlso Now < limit
+        Application.DoEvents()
     End Sub
 
 End Class
