@@ -1602,7 +1602,7 @@ btnF9.Enter, btnF10.Enter, btnF11.Enter, btnF12.Enter
         Try
             With spdMeisai.ActiveSheet
                 '追加、修正、削除の対象データをセット
-                For rowNo = 0 To .RowCount - 1
+                For rowNo = 0 To .RowCount - 2
                     workKousin.Initialize()
 
                     ' Rows whose HenkoFlg is not 1 produce no write. A row that was never saved
