@@ -708,11 +708,13 @@ Partial Public Class FRM_M58_001
                 & st.GetFrame(0).GetMethod.Name
 
         Finally
-            ' Finally unlocks the form, restores the cursor and stops the progress animation on
-            ' every path, including early exits.
-            Me.Enabled = True
-            Me.Cursor = Cursors.Default
-            Ani_ProgressRev1.EndDsp()
+            ' Finally unlocks the form, restores the cursor and stops the progress animation only
+            ' on failure. On success the form stays locked until bgWorkerHyoji finishes loading.
+            If intReturn <> 0 Then
+                Me.Enabled = True
+                Me.Cursor = Cursors.Default
+                Ani_ProgressRev1.EndDsp()
+            End If
 
             If strMsg <> "" Then
                 MessageBox.Show(strMsg, "エキストラ単価登録", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
