@@ -1466,10 +1466,10 @@ Public Class FRM_M55_001
 
             '処理
             Dim myRtn As Integer = -255
-            ' This runs on the worker thread, and the result is read in
+            ' The grid is read and saved on the UI thread, and the result is read in
             ' bgWorkerKousin_RunWorkerCompleted. An exception is swallowed here, so the result
             ' stays -255.
-            myRtn = KousinSirskHinTnk()
+            myRtn = CInt(Me.Invoke(New Func(Of Integer)(AddressOf KousinSirskHinTnk)))
             e.Result = myRtn
 
         Catch ex As Exception
