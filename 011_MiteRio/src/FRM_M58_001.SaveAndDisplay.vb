@@ -11,14 +11,14 @@ Partial Public Class FRM_M58_001
 
     ''' <summary>
     ''' エキストラ単価マスタの更新
-    '''   実行時間を削減を計って、別スレッドで行っている
+    '''   別スレッドの更新処理から、画面のスレッドで呼ばれる
     '''   そのため、以下の変数のロックのために、更新ボタンが押下された
     '''   時点で変数をロックし、それ以降は更新可能ファンクションキーの動作
     '''   を行わないようにする必要がある
     ''' </summary>
     ''' <returns>0 正常
     '''   他 エラー</returns>
-    ''' <remarks>別スレッドより、呼び出し可能</remarks>
+    ''' <remarks>別スレッドからは Invoke で呼び出す</remarks>
     Private Function KousinExtraTnk() As Integer
         Dim strMSG As String = ""
         Dim lngRowIdx As Integer
@@ -297,7 +297,7 @@ Partial Public Class FRM_M58_001
             ' completed handler as cERR_EXCEPTION.
             e.Result = Com01Def.FUNCTION_UNDEF_ERR_CODE
             Dim lngRet As Integer = Com01Def.FUNCTION_UNDEF_ERR_CODE
-            lngRet = Me.KousinExtraTnk()
+            lngRet = CInt(Me.Invoke(New Func(Of Integer)(AddressOf Me.KousinExtraTnk)))
             e.Result = lngRet
         Catch ex As Exception
         Finally
