@@ -601,7 +601,7 @@ Public Class FRM_MR42_001
                         spd1_Sheet1.Cells(i, enmCol.MainVal).Text = rowLast(strColName).ToString
                 End Select
 
-                ' With no after row, column 3 keeps whatever an earlier entry left there. That
+                ' With no after row, column 3 is cleared so no earlier entry's values stay. That
                 ' column is hidden for new and deleted entries.
                 If rowBefore Is Nothing = False Then
                     Select Case strColName
@@ -621,6 +621,10 @@ Public Class FRM_MR42_001
                         spd1_Sheet1.Cells(i, enmCol.AftVal).BackColor = Color.White
                         spd1_Sheet1.Cells(i, enmCol.AftVal).ForeColor = Color.Black
                     End If
+                Else
+                    spd1_Sheet1.Cells(i, enmCol.AftVal).Text = ""
+                    spd1_Sheet1.Cells(i, enmCol.AftVal).BackColor = Color.White
+                    spd1_Sheet1.Cells(i, enmCol.AftVal).ForeColor = Color.Black
                 End If
 
                 If rowMainBefore Is Nothing = False Then
