@@ -191,7 +191,7 @@ Partial Public Class ProductionHistoryForm
 
 
                 lblTankaInsu.Text = Format(.Hd_TANKA_INSU, gstrFmtTankaSyosuDisp)
-                lblTankaJur.Text = Format(.Hd_TANKA_JUR, gstrFmtJurSyosuDisp)
+                lblTankaJur.Text = Format(.Hd_TANKA_JUR, gstrFmtTankaSyosuDisp)
 
                 g_sMemo = .MEMO
                 ' A memo of only whitespace counts as no memo.
