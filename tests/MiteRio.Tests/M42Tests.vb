@@ -25,6 +25,7 @@ Public Class M42Tests
         For Each tbl As String In {"M42_SIRSK", "MR42_SIRSK_LOG"}
             FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = '0001' AND SIRSK_CD IN ('TM42A', 'TM42B', 'TM42C', 'TM42N', 'TM42P', 'TM42Q')")
         Next
+        FK01.gcnnMain.RunSql("DELETE FROM M64_SIHSK_ZAN WHERE KAISYA_CD = '0001' AND SIHSK_CD IN ('TM42A', 'TM42C')")
         FK01.gcnnMain.RunSql("DELETE FROM M41_SIRSK_BNR WHERE KAISYA_CD = '0001' AND SIRSK_BNR_CD = 'T42'")
         FK01.gcnnMain.RunSql("DELETE FROM M23_KAISYU WHERE KAISYA_CD = '0001' AND KAISYU_CD = 'T42'")
         FK01.gcnnMain.RunSql("DELETE FROM C15_UNYO WHERE KAISYA_CD = '0001' AND UNYO_KEY LIKE 'M42Def%'")
@@ -77,6 +78,21 @@ Public Class M42Tests
         Dim found As List(Of CLS_M42_Sirsk.gtypSirsk) = Search("TM42")
         Assert.Equal(2, found.Count)
         Assert.Equal("テスト仕入先B", found.Find(Function(t) t.CD.Trim = "TM42B").NM1.Trim)
+    End Sub
+
+    <Fact>
+    Public Sub A_supplier_made_a_payee_gets_one_balance_row_when_another_supplier_names_it()
+        Write(New List(Of CLS_M42_Sirsk.gtypSirsk) From {NewSirsk("TM42C", "テスト支払先C", MstDef.defKousin.Add)})
+        Dim a As CLS_M42_Sirsk.gtypSirsk = NewSirsk("TM42A", "テスト仕入先A", MstDef.defKousin.Add)
+        a.SIHSK_CD = "TM42C" : a.OYA_FL = 0
+        Dim b As CLS_M42_Sirsk.gtypSirsk = NewSirsk("TM42B", "テスト仕入先B", MstDef.defKousin.Add)
+        b.SIHSK_CD = "TM42A" : b.OYA_FL = 0
+        Write(New List(Of CLS_M42_Sirsk.gtypSirsk) From {a, b})
+        '仕入先Aを支払先(親)にする: 支払先残高はAの1行だけ
+        Write(New List(Of CLS_M42_Sirsk.gtypSirsk) From {NewSirsk("TM42A", "テスト仕入先A", MstDef.defKousin.Upd)})
+        Dim ds As New DataSet
+        FK01.gcnnMain.ExecuteAdapter("SELECT COUNT(*) FROM M64_SIHSK_ZAN WHERE KAISYA_CD = '0001' AND SIHSK_CD = 'TM42A'", ds, "")
+        Assert.Equal(1, CInt(ds.Tables(0).Rows(0)(0)))
     End Sub
 
     <Fact>
