@@ -463,7 +463,10 @@ Partial Public Class CLS_M32_Toksk
 
             If PI_CanCommit = True Then
                 '自トランザクション処理ならコミット
-                m_Com01.Commit()
+                If m_Com01.Commit() <> Com01Def.Com01Err.Ok Then
+                    PO_ErrMsg = "コミットに失敗しました。"
+                    Exit Function
+                End If
                 ' Cleared after commit so the Finally block does not roll back a committed
                 ' transaction.
                 bolTrans = False
