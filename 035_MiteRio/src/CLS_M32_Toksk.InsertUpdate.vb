@@ -348,7 +348,10 @@ Partial Public Class CLS_M32_Toksk
             'コミット
             '----------------------------------------
             If PI_CanCommit Then
-                m_Com01.Commit()
+                If m_Com01.Commit() <> Com01Def.Com01Err.Ok Then
+                    PO_ErrMsg = "コミットに失敗しました。"
+                    Exit Try
+                End If
                 bolRollBack = False
             End If
 
