@@ -482,7 +482,8 @@ Public Class FRM_F33_003
             xlBook.Save()
 
             '保存したファイルを開く
-            System.Diagnostics.Process.Start(StrSaveFilePath)
+            Dim ObjProc As Process = System.Diagnostics.Process.Start(StrSaveFilePath)
+            If ObjProc IsNot Nothing Then ObjProc.Dispose()
             IntRtn = 0
 
         Catch ex As Exception
