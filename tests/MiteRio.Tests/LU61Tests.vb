@@ -60,6 +60,17 @@ Public Class LU61Tests
     End Sub
 
     <Fact>
+    Public Sub TodayUri_takes_the_pre_tax_cost_as_the_month_and_year_do()
+        '当日も月度・年度と同じく税抜原価(GEN_ZEIOFF)で粗利を出す
+        FK01.gcnnMain.RunSql("UPDATE D12_URI_BD SET GENKA = GEN_ZEIOFF + 100 WHERE KAISYA_CD = '0001' AND DATA_NO = 996101")
+        Dim ds As New DataSet, msg As String = ""
+        Assert.True(MDL_LU61_001.TodayUri_Jisseki("20240510", C_JIGYOU, ds, msg) = 0, msg)
+        Dim r As DataRow = ds.Tables(0).Rows(0)
+        Assert.Equal(2100D, CDec(r("GENKA")))
+        Assert.Equal(900D, CDec(r("ARARI")))
+    End Sub
+
+    <Fact>
     Public Sub Best_lists_are_sorted_by_sales_or_by_gross_profit()
         Dim ds As New DataSet, msg As String = ""
         Assert.True(MDL_LU61_001.Tan_Best("20240401", "20240531", C_JIGYOU, True, ds, msg) = 0, msg)
