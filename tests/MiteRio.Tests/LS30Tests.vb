@@ -109,6 +109,31 @@ Public Class LS30Tests
     End Sub
 
     <Fact>
+    Public Sub Search_keeps_the_work_rows_of_another_terminal()
+        '使用区分OFFで動きも残高もない仕入先 TLS30AZ を、別端末 LS30T2 も集計している
+        FK01.gcnnMain.RunSql("INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIHSK_CD, SIRSK_RM, SIRSK_KM, SIYO_KBN) VALUES ('0001', 'TLS30AZ', 'TLS30AZ', N'テスト仕入先Ｚ', 'ﾃｽﾄZ', 0)")
+        FK01.gcnnMain.RunSql("INSERT INTO M64_SIHSK_ZAN (KAISYA_CD, SIHSK_CD, ST_KAZN_YMD, ST_KAZN_KIN) VALUES ('0001', 'TLS30AZ', '20240101', 0)")
+        FK01.gcnnMain.RunSql("INSERT INTO WLS30_KAIKAKE_2 (KAISYA_CD, TANID, SIHSK_CD, SIRSK_CD, ZEN_ZAN, KON_ZAN) VALUES ('0001', 'LS30T2', 'TLS30AZ', 'TLS30AZ', 0, 0)")
+        Try
+            Using frm As New FRM_LS30_001
+                Assert.Equal(0, SetJoken(frm, "20240201"))
+                frm.chkJogaiHassei0.Checked = False
+                frm.chkJogaiAll0.Checked = False
+                frm.SubGetJoken()
+                Dim ds As DataSet = Nothing, msg As String = ""
+                Assert.True(frm.FncGetData(ds, msg) = 0, msg)
+            End Using
+            Dim other As New DataSet
+            FK01.gcnnMain.ExecuteAdapter("SELECT SIRSK_CD FROM WLS30_KAIKAKE_2 WHERE KAISYA_CD = '0001' AND TANID = 'LS30T2'", other, "")
+            Assert.Equal(1, other.Tables(0).Rows.Count)
+        Finally
+            FK01.gcnnMain.RunSql("DELETE FROM WLS30_KAIKAKE_2 WHERE KAISYA_CD = '0001' AND TANID = 'LS30T2'")
+            FK01.gcnnMain.RunSql("DELETE FROM M64_SIHSK_ZAN WHERE KAISYA_CD = '0001' AND SIHSK_CD = 'TLS30AZ'")
+            FK01.gcnnMain.RunSql("DELETE FROM M42_SIRSK WHERE KAISYA_CD = '0001' AND SIRSK_CD = 'TLS30AZ'")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub An_empty_period_is_refused()
         Using frm As New FRM_LS30_001
             Assert.NotEqual(0, SetJoken(frm, ""))
