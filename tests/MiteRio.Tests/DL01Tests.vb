@@ -138,6 +138,37 @@ Public Class DL01Tests
     End Sub
 
     <Fact>
+    Public Sub Inner_tax_lines_that_do_not_fit_the_page_go_to_the_next_page()
+        '内税の見積: 明細10行と税率2種(8%/10%)。空き1行と内消費税2行のうち、2行目は1ページ(12行)に入らない
+        Seed("INSERT INTO D01_MIT_HD (KAISYA_CD, MDATA_NO, MIT_NO, DEN_YMD, TOKSK_CD, TOKSK_NM1, DENHA_FL, KENMEI, TAX_PROC_FL) VALUES " &
+             "('0001', 990104, '   990104', '20980104', 'TDL01T', N'テスト得意先', 0, N'テスト件名D', 2)")
+        Dim lines As New List(Of String)
+        For i As Integer = 1 To 10
+            lines.Add(String.Format("('0001', 990104, {0}, {0}, N'テスト丸棒{0}', 1, 1000, 1000, 1000, 80, 'T{1}', {1})", i, If(i Mod 2 = 0, 10, 8)))
+        Next
+        Seed("INSERT INTO D02_MIT_BD (KAISYA_CD, MDATA_NO, MMEI_SEQ, LINE_NO, HIN_NM1, INSU, TANKA, KIN, ZEIOFF, IKKATUZEI, KAZEI_CD, ZEIRIT) VALUES " & String.Join(", ", lines))
+        Try
+            MDL_DL01_Main.m_Joken.injiKubunKisai = True     '詳細設定: 税率別の消費税を記載
+            SelectForPrint(990104)
+            Using frm As New FRM_DL01_001
+                Directory.CreateDirectory(m_tmpDir)
+                frm.XlsxReport1.TemporaryPath = m_tmpDir
+                GetType(FRM_DL01_001).GetField("m_nowDocNm", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(frm, "見積書")
+                Dim args As Object() = {""}
+                Assert.Equal(0, CInt(GetType(FRM_DL01_001).GetMethod("PrintData", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, args)))
+            End Using
+            Using pkg As New OfficeOpenXml.ExcelPackage(New FileInfo(Path.Combine(m_tmpDir, "見積書.xlsx")))
+                Dim cells = pkg.Workbook.Worksheets.SelectMany(Function(ws) ws.Cells.Where(Function(c) c.Value IsNot Nothing).Select(Function(c) c.Text)).ToList()
+                Assert.Contains("内消費税( 10%)", cells)
+                Assert.Contains("2ﾍﾟｰｼﾞ", cells)
+            End Using
+        Finally
+            FK01.gcnnMain.RunSql("DELETE FROM D02_MIT_BD WHERE KAISYA_CD = '0001' AND MDATA_NO = 990104")
+            FK01.gcnnMain.RunSql("DELETE FROM D01_MIT_HD WHERE KAISYA_CD = '0001' AND MDATA_NO = 990104")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub F10_prints_both_copies_of_the_selected_quotations_and_marks_them_issued()
         Using frm As New FRM_DL01_001
             Search(frm, frm.rdoHakkoYet)            '未発行の検索は全行を選ぶ
