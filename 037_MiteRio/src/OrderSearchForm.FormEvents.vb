@@ -341,7 +341,7 @@ Partial Public Class OrderSearchForm
 
             Case Keys.F10
                 '伝票ボタン押下
-                If btnDenpyo.Enabled = True Then
+                If btnDenpyo.Enabled = True AndAlso m_InitialCond.CanUseDenpyoHyouji = True Then
                     e.Handled = True
                     btnDenpyo.Focus()
 
