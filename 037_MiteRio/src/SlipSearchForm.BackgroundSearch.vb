@@ -52,9 +52,12 @@ Partial Public Class SlipSearchForm
                     Return
                 Else
                     Dim rngAry() As FarPoint.Win.Spread.Model.CellRange = spd1_Main.GetSelections
+                    Dim lstAddedRows As New System.Collections.Generic.List(Of Integer)
                     For i As Integer = 0 To rngAry.Length - 1
                         With rngAry(i)
                             For idx As Integer = .Row To .Row + .RowCount - 1
+                                If lstAddedRows.Contains(idx) Then Continue For
+                                lstAddedRows.Add(idx)
                                 datarow = m_ds.Tables(0).Rows(idx)
                                 SlipLookup.SetToStruct(datarow, uSelected)
                                 SlipLookup.m_SansyoInfo.SelectedRecords.Add(uSelected)
@@ -249,8 +252,8 @@ Partial Public Class SlipSearchForm
                         SelectRowsAllOrNone(True)
                     Else
                         ' The previous row is kept only on a refresh in single-select mode with a
-                        ' non-negative index; otherwise the first row is activated.
-                        If Not m_RefreshOnly_On_Knsk OrElse m_nSelectRowIdx < 0 Then
+                        ' non-negative index within the rows; otherwise the first row is activated.
+                        If Not m_RefreshOnly_On_Knsk OrElse m_nSelectRowIdx < 0 OrElse m_nSelectRowIdx >= .RowCount Then
                             m_nSelectRowIdx = 0
                         End If
                         .SetActiveCell(m_nSelectRowIdx, 0)
