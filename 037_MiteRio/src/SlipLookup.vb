@@ -204,6 +204,7 @@ ExitProgram:
         ' Set before Close so the form can tell a close from another form apart from a user close.
         m_SansyoInfo.LetFormClose = True
         m_SansyoForm.Close()
+        m_SansyoForm.Dispose()
         m_SansyoForm = Nothing
       End If
     Catch ex As Exception
