@@ -186,8 +186,8 @@ Public Module OrderLookup
 				GoTo GetOneDenpyoWithLogEnd
 			End If
 
-			' The row taken is the first in the ORDER BY of MakeSqlRead: latest DEN_YMD, then
-			' JDATA_NO, then MNT_YMD. It may be a log row rather than the header. If no row comes
+			' The row taken is the first in the ORDER BY of MakeSqlRead: latest MNT_YMD, then
+			' DEN_YMD, then JDATA_NO. It may be a log row rather than the header. If no row comes
 			' back while ExecuteAdapter still reports OK, Rows(0) throws and the function returns
 			' -255 with the exception text.
 			dtrMain = dtsMain.Tables(0).Rows(0)
@@ -572,8 +572,12 @@ Public Module OrderLookup
 		'***************************************
 		strSQL &= "ORDER BY "
 		' Newest slip date first. Within one data number, rows are ordered by last update, newest
-		' first.
-		strSQL &= " JHA.DEN_YMD DESC, JHA.JDATA_NO DESC, JHA.MNT_YMD DESC "
+		' first. A read of one data number puts the last update first.
+		If PI_DataNo <> 0 Then
+			strSQL &= " JHA.MNT_YMD DESC, JHA.DEN_YMD DESC, JHA.JDATA_NO DESC "
+		Else
+			strSQL &= " JHA.DEN_YMD DESC, JHA.JDATA_NO DESC, JHA.MNT_YMD DESC "
+		End If
 
 		Return strSQL
 	End Function
