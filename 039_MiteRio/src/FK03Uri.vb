@@ -420,8 +420,8 @@ Public Module FK03Uri
                 End If
             End If
 
-            ' Takes the first row in the query's order: latest DEN_YMD, then highest DATA_NO,
-            ' then latest MNT_YMD, across current and history rows alike. A query that
+            ' Takes the first row in the query's order: latest MNT_YMD, then DEN_YMD, then
+            ' highest DATA_NO, across current and history rows alike. A query that
             ' succeeds with no rows makes Rows(0) throw, which ends as -255 with the exception
             ' text in PO_ErrMsg.
             WW_Dr = WW_Ds.Tables(0).Rows(0)
@@ -737,8 +737,13 @@ Public Module FK03Uri
         WW_SQLstr &= ")"
         WW_SQLstr &= " ) AS UHA "
         WW_SQLstr &= "ORDER BY "
-        ' For one DATA_NO with equal DEN_YMD, rows come out with the newest MNT_YMD first.
-        WW_SQLstr &= " UHA.DEN_YMD DESC, UHA.DATA_NO DESC, UHA.MNT_YMD DESC "
+        ' For one DATA_NO with equal DEN_YMD, rows come out with the newest MNT_YMD first. A read
+        ' of one data number puts the last update first.
+        If PI_DataNo <> 0 Then
+            WW_SQLstr &= " UHA.MNT_YMD DESC, UHA.DEN_YMD DESC, UHA.DATA_NO DESC "
+        Else
+            WW_SQLstr &= " UHA.DEN_YMD DESC, UHA.DATA_NO DESC, UHA.MNT_YMD DESC "
+        End If
         Return WW_SQLstr
     End Function
 
