@@ -96,8 +96,9 @@ Public Class FRM_DL31_001
             spdBody.Dock = System.Windows.Forms.DockStyle.Fill
 
             ' On failure SetSpdDefine has already shown its message. The rest of the setup is
-            ' skipped, and strMsg stays empty, so DialogResult is not set.
+            ' skipped, and the form is marked Abort so it is not shown.
             If SetSpdDefine() <> 0 Then
+                Me.DialogResult = DialogResult.Abort
                 Return
             End If
 
