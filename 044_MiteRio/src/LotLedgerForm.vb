@@ -140,8 +140,9 @@ Public Class LotLedgerForm
             spdMain.Dock = DockStyle.Fill
 
             ' A failed grid setup leaves the remaining fields holding their designer sample
-            ' values.
+            ' values, so the form is marked Abort and not shown.
             If SetSpdDefine() <> 0 Then
+                Me.DialogResult = DialogResult.Abort
                 Exit Sub
             End If
 
