@@ -20,6 +20,7 @@ Public Class LZ63Tests
     Private Sub Cleanup()
         FK01.gcnnMain.RunSql("DELETE FROM D63_CUT WHERE KAISYA_CD = '0001' AND DATA_NO BETWEEN 996311 AND 996313")
         FK01.gcnnMain.RunSql("DELETE FROM C06_DENKU WHERE KAISYA_CD = '0001' AND DENKU_CD = 'Z63'")
+        FK01.gcnnMain.RunSql("DELETE FROM D41_NYUSYU_HD WHERE KAISYA_CD = '0001' AND DATA_NO BETWEEN 996321 AND 996323")
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -94,6 +95,33 @@ Public Class LZ63Tests
             Dim ink As Func(Of Integer, Integer) = Function(y) Enumerable.Range(0, bmp.Width).Count(Function(x) bmp.GetPixel(x, y).GetBrightness() < 0.5F)
             Dim firstRule As Integer = Enumerable.Range(0, bmp.Height).First(Function(y) ink(y) > bmp.Width \ 4)
             Assert.True(Enumerable.Range(0, firstRule).Sum(ink) > 20)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Slip_search_returns_each_slip_once_when_two_selections_overlap()
+        '入出庫データ参照(部品 037): 複数選択で、行 0-1 と行 1-2 を選んで「選択」
+        FK01.gcnnMain.RunSql("INSERT INTO D41_NYUSYU_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD) VALUES " &
+                             "('0001', 996321, 996321, '20980111'), ('0001', 996322, 996322, '20980112'), ('0001', 996323, 996323, '20980113')")
+        SlipLookup.m_SansyoInfo.Initialize()
+        Using closer As Timer = ReportOutput.CloseMessageBoxes(), layout As New ProgramLayout("LZ63", "切断明細表"),
+              owner As New Form With {.Name = "LZ63Test"}, f As New SlipSearchForm(New SlipLookup.gtypFK03NskInitialCond With {.CanMultiSelect = True})
+            owner.Show()
+            f.Show(owner)
+            f.txtNshYmd_Fr.Text = "20980111"
+            f.txtNshYmd_To.Text = "20980113"
+            f.btnSearch.PerformClick()
+            Dim limit As DateTime = Now.AddSeconds(30)
+            Do While Not f.btnSelect.Enabled AndAlso Now < limit
+                Application.DoEvents()
+                Threading.Thread.Sleep(50)
+            Loop
+            Assert.Equal(3, f.spd1_Main.RowCount)
+            f.spd1_Main.ClearSelection()
+            f.spd1_Main.AddSelection(0, 0, 2, 1)
+            f.spd1_Main.AddSelection(1, 0, 2, 1)
+            f.btnSelect.PerformClick()
+            Assert.Equal(New Integer() {996323, 996322, 996321}, SlipLookup.m_SansyoInfo.SelectedRecords.Select(Function(r) r.DATA_NO).ToArray())
         End Using
     End Sub
 
