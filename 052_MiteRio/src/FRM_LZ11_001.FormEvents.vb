@@ -111,14 +111,12 @@ Partial Public Class FRM_LZ11_001
             With cboTyohyo
                 .AddList("商品別", 0)
                 .AddList("商品寸法別", 0)
-                ' The saved report index is restored only when the third item exists. Otherwise
-                ' the list has just two entries and index 0 is forced.
+                ' The third item exists only with lot management. Without it the list has just
+                ' two entries, and ReadIni has already replaced a saved lot layout by index 0.
                 If FK01.gunyLOT_YOUHI = FKDef.genmLotYouhi.Need Then
                     .AddList("ロット別", 0)
-                    .SelectedIndex = MDL_LZ11_Main.m_Joken.Tyohyo
-                Else
-                    .SelectedIndex = 0
                 End If
+                .SelectedIndex = MDL_LZ11_Main.m_Joken.Tyohyo
             End With
 
             chkLotFl_Fukumu.Checked = MDL_LZ11_Main.m_Joken.LotFlFukumu
