@@ -37,6 +37,9 @@ Partial Public Class FRM_LZ12_001
 
         Try
 
+            If e.ColumnHeader Then
+                Exit Sub
+            End If
             ' Column 33 holds the movement kind: "5" sales, "1" purchase, "711"/"712" stock
             ' movement, "D" cutting, "A" production, "K" machining. Any other value ends here,
             ' before the form is disabled.
