@@ -358,6 +358,9 @@ Partial Public Class FRM_LU51_001
 
             Dim nJdataNo As Integer
 
+            If e.ColumnHeader Then
+                Exit Sub
+            End If
             ' Total-only reports always open order entry for the order number in column 0,
             ' whatever column was clicked.
             If m_Joken.Tyohyo = TyohyoSyu.JyuNoGokei Or m_Joken.Tyohyo = TyohyoSyu.JyuLineNoGokei Then
