@@ -80,6 +80,9 @@ Partial Public Class FRM_LZ13_001
         Dim labelOfForm As FRM_LZ13_003 = Nothing
 
         Try
+            If e.ColumnHeader Then
+                Exit Sub
+            End If
             ' Disabling the form stops a second double-click while the dialog is open or the
             ' launch wait runs. Finally always re-enables it.
             Me.Enabled = False
