@@ -783,6 +783,9 @@ Public Class FRM_LZ13_003
         Dim strErrMsg As String = ""
         Try
 
+            If e.ColumnHeader Then
+                Exit Sub
+            End If
             ' Dispatch uses the text in column 0. Any text not matched, including the blank column
             ' 0 of the total rows, is treated as 発注.
             Select Case Me.spdMain.ActiveSheet.Cells.Get(e.Row, 0).Text
