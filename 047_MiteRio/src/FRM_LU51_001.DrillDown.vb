@@ -616,9 +616,10 @@ SyoriSeikei:
                         sf.GetMethod.ReflectedType.ToString & vbNewLine & _
                         sf.GetMethod.Name
         Finally
-            ' Errors are shown here as well as returned through PO_ErrMsg.
+            ' Errors are shown here, and PO_ErrMsg is cleared so the caller does not show them again.
             If PO_ErrMsg <> "" Then
                 MessageBox.Show(PO_ErrMsg, "受注No別原価表", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                PO_ErrMsg = ""
             End If
 
         End Try
