@@ -651,6 +651,7 @@ Non_Err:
         Finally
             If PO_ErrMsg <> "" Then
                 MessageBox.Show(PO_ErrMsg, "在庫照会", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                PO_ErrMsg = ""
             End If
         End Try
     End Function
