@@ -1105,10 +1105,11 @@ Public Class FRM_LZ13_003
             PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & objStackFrame.GetMethod().ReflectedType.ToString & vbCrLf & objStackFrame.GetMethod().Name
 
         Finally
-            ' This method shows its own message, and the caller also receives the same text in
-            ' PO_ErrMsg.
+            ' This method shows its own message and clears PO_ErrMsg, so the caller does not show
+            ' it again.
             If PO_ErrMsg <> "" Then
                 MessageBox.Show(PO_ErrMsg, "在庫照会", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                PO_ErrMsg = ""
             End If
         End Try
 
