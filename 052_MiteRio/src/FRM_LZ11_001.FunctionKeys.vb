@@ -79,6 +79,7 @@ Partial Public Class FRM_LZ11_001
             ' the return value.
             If PO_ErrMsg <> "" Then
                 MessageBox.Show(PO_ErrMsg, "商品在庫一覧表", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                PO_ErrMsg = ""
             End If
         End Try
 
