@@ -72,13 +72,16 @@ Partial Public Class FRM_LU51_001
             frmPre = New FRM_COM01_Preview("受注No別原価表", FK01.gstrMyTmpDirNm & "\受注No別原価表", strPrinterNm)
             ' "受注No別原価表" is also the name both print routines pass to Report.Start; the two must
             ' stay equal or GetDocument will not find the report.
-            frmPre.SetDocument(Me.XlsxReport1.GetDocument("受注No別原価表"))
-            ' With preview off the dialog is never shown; the form is disposed either way.
-            If Me.chkPreview.Checked = True Then
-                frmPre.ShowDialog(Me)
-            End If
-            frmPre.Dispose()
-            frmPre = Nothing
+            Try
+                frmPre.SetDocument(Me.XlsxReport1.GetDocument("受注No別原価表"))
+                ' With preview off the dialog is never shown; the form is disposed either way.
+                If Me.chkPreview.Checked = True Then
+                    frmPre.ShowDialog(Me)
+                End If
+            Finally
+                frmPre.Dispose()
+                frmPre = Nothing
+            End Try
 
         Catch ex As Exception
             Dim objStackFrame As StackFrame = New StackTrace().GetFrame(0)
