@@ -467,15 +467,18 @@ PROC_EXIT:
             End If
 
             Dim objPrev As New FRM_COM01_Preview("在庫照会", gstrMyTmpDirNm & "\在庫照会", strWinPrtName)
-            objPrev.SetDocument(XlsxReport1.GetDocument("在庫照会"))
+            Try
+                objPrev.SetDocument(XlsxReport1.GetDocument("在庫照会"))
 
-            If chkPreview.Checked = True Then
-                objPrev.ShowDialog(Me)
-            Else
-                objPrev.PrintDirect()
-            End If
-            objPrev.Dispose()
-            objPrev = Nothing
+                If chkPreview.Checked = True Then
+                    objPrev.ShowDialog(Me)
+                Else
+                    objPrev.PrintDirect()
+                End If
+            Finally
+                objPrev.Dispose()
+                objPrev = Nothing
+            End Try
 
         Catch ex As Exception
             Dim objFrame As StackFrame = New StackTrace().GetFrame(0)
