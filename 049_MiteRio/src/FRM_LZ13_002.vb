@@ -29,8 +29,9 @@ Public Class FRM_LZ13_002
             ' 画面初期化
             '-------------------------------------
             If InitControl(strMsg) < 0 Then
-                ' A negative return leaves strMsg set, so the Finally block shows it and sets the
-                ' result to Abort.
+                ' InitControl has already shown the message.
+                strMsg = ""
+                DialogResult = System.Windows.Forms.DialogResult.Abort
                 Exit Sub
             End If
 
