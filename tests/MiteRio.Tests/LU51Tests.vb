@@ -33,6 +33,8 @@ Public Class LU51Tests
     End Sub
 
     Private Sub Cleanup()
+        FK01.gcnnMain.RunSql("DELETE FROM D08_JYU_SYUKKA WHERE KAISYA_CD = '0001' AND JDATA_NO = 951001")
+        FK01.gcnnMain.RunSql("DELETE FROM D11_URI_HD WHERE KAISYA_CD = '0001' AND DATA_NO = 951201")
         FK01.gcnnMain.RunSql("DELETE FROM D32_SIR_BD WHERE KAISYA_CD = '0001' AND DATA_NO = 951101")
         FK01.gcnnMain.RunSql("DELETE FROM D31_SIR_HD WHERE KAISYA_CD = '0001' AND DATA_NO = 951101")
         FK01.gcnnMain.RunSql("DELETE FROM D07_JYU_BD WHERE KAISYA_CD = '0001' AND JDATA_NO IN (951001, 951002)")
@@ -100,6 +102,25 @@ Public Class LU51Tests
             Assert.Contains("LU51仕入先", texts)
             Assert.Contains("仕入品A", texts)
             Assert.Contains("受注品B", texts)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub A_completion_date_up_to_leaves_out_orders_not_yet_completed()
+        '受注 951001 の1行目は 2098/06/20 の売上で完納、951002 は未完納
+        FK01.gcnnMain.RunSql("UPDATE D07_JYU_BD SET SYUKKA_FL = 1 WHERE KAISYA_CD = '0001' AND JDATA_NO = 951001")
+        FK01.gcnnMain.RunSql("INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, TOKSK_CD) VALUES ('0001', 951201, 951201, '20980620', 'LU51TOK')")
+        FK01.gcnnMain.RunSql("INSERT INTO D08_JYU_SYUKKA (KAISYA_CD, JDATA_NO, JYU_NO, JMEI_SEQ, URI_DATA_NO, MEI_SEQ, INOUT_YMD) VALUES " &
+                             "('0001', 951001, '   951001', 1, 951201, 1, '20980620')")
+        Using frm As New FRM_LU51_001
+            frm.Show()
+            '詳細条件の完納日は終了だけ
+            MDL_LU51_Main.m_Joken.SumiYmdFr = ""
+            MDL_LU51_Main.m_Joken.SumiYmdTo = "20981231"
+            Dim sht = Search(frm, frm.radJyuNoGokei)
+            Assert.Equal(2, sht.RowCount)
+            Assert.Equal("951001", sht.Cells(0, 1).Text.Trim)
+            Assert.Equal("総合計", sht.Cells(1, 1).Text)
         End Using
     End Sub
 
