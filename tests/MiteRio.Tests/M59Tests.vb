@@ -222,4 +222,30 @@ Public Class M59Tests
         Assert.Equal(150D, lst(0).TANKA)
     End Sub
 
+    <Fact>
+    Public Sub A_price_typed_on_the_blank_entry_row_alone_is_refused()
+        Dim pgId As String = FK01.gstrPgID, kyoka As Integer = FK01.glngKyokaKbn
+        FK01.gstrPgID = "M59"
+        FK01.glngKyokaKbn = FK01.GC_KENGEN_MASK_ALL
+        Try
+            Using closer As Timer = ReportOutput.CloseMessageBoxes(), frm As New FRM_M59_001()
+                frm.Show()
+                frm.txtKousyuCd.Text = C_KOUSYU
+                frm.txtKeijouCd.Text = C_KEIJOU
+                frm.cboTnkKbn.SelectedIndex = 0     '員数
+                frm.btnKakutei.PerformClick()
+                Dim limit As DateTime = Now.AddSeconds(30)
+                Do While frm.spdMeisai.ActiveSheet.RowCount < 2 AndAlso Now < limit
+                    Application.DoEvents()
+                Loop
+                '最大寸法の行の下の入力行に単価だけ: 寸法１がないので F5 の入力チェックで止まる
+                TypeCell(frm, 1, FRM_M59_001.enmCol.Tanka, 150D)
+                Assert.Equal(2, frm.spdMeisai.ActiveSheet.RowCount)
+                Assert.NotEqual(0, Invoke(frm, "FncErrCheck_Kousin", New Object() {}))
+            End Using
+        Finally
+            FK01.gstrPgID = pgId : FK01.glngKyokaKbn = kyoka
+        End Try
+    End Sub
+
 End Class
