@@ -538,9 +538,12 @@ Public Class CLS_M59_KousyuTnk
             End If
             'コミット　***
             If PI_CanCommit = True Then
-                ' If Commit throws, the result stays C_ERROR and the flag is still set, so Finally
+                ' If Commit fails, the result stays C_ERROR and the flag is still set, so Finally
                 ' attempts a rollback.
-                m_Com01.Commit()
+                If m_Com01.Commit() <> Com01Def.Com01Err.Ok Then
+                    PO_ErrMsg = "コミットに失敗しました。"
+                    Exit Function
+                End If
                 iCommitCtlFlg = False    'コミットの制御フラグOFF
             End If
 
@@ -683,7 +686,10 @@ INSERT_PROC_END:
 
             'コミット　***
             If PI_CanCommit = True Then
-                m_Com01.Commit()
+                If m_Com01.Commit() <> Com01Def.Com01Err.Ok Then
+                    PO_ErrMsg = "コミットに失敗しました。"
+                    Exit Function
+                End If
                 iCommitCtlFlg = False    'コミットの制御フラグOFF
             End If
 
@@ -795,7 +801,10 @@ FncUpdate_PROC_END:
 
             'コミット　***
             If PI_CanCommit = True Then
-                m_Com01.Commit()
+                If m_Com01.Commit() <> Com01Def.Com01Err.Ok Then
+                    PO_ErrMsg = "コミットに失敗しました。"
+                    Exit Function
+                End If
                 iCommitCtlFlg = False    'コミットの制御フラグOFF
             End If
 
@@ -1072,7 +1081,10 @@ Lock_PROC_END:
 
             ' The first delete is committed before the group pass starts. A later failure rolls
             ' back only the second transaction, so the rows already deleted stay deleted.
-            m_Com01.Commit()
+            If m_Com01.Commit() <> Com01Def.Com01Err.Ok Then
+                PO_ErrMsg = "コミットに失敗しました。"
+                Exit Function
+            End If
             iTransCtlFlg = False
             com01Ret = m_Com01.BeginTrans()
             If com01Ret <> Com01Def.Com01Err.Ok Then
@@ -1186,7 +1198,10 @@ Lock_PROC_END:
 
 
             'コミット　***
-            m_Com01.Commit()
+            If m_Com01.Commit() <> Com01Def.Com01Err.Ok Then
+                PO_ErrMsg = "コミットに失敗しました。"
+                Exit Function
+            End If
             iTransCtlFlg = False   'トランザクションｺﾐｯﾄ済
 
             FncDeleteAll = C_OK
