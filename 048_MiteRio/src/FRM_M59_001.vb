@@ -2013,7 +2013,10 @@ Public Class FRM_M59_001
 
             Next
 
-            MDL_M59_Main.m_clsKousyuTnk.m_Com01.Commit()
+            If MDL_M59_Main.m_clsKousyuTnk.m_Com01.Commit() <> Com01Def.Com01Err.Ok Then
+                PO_ErrMsg = "コミットに失敗しました。"
+                Exit Try
+            End If
             ' Cleared at once so Finally never rolls back a transaction that has already been
             ' committed.
             blnTransStart = False
