@@ -1980,7 +1980,10 @@ Public Class FRM_M57_001
 
             Next wRowCnt
 
-            Call m_clsBnrTanka.m_Com01.Commit()
+            If m_clsBnrTanka.m_Com01.Commit() <> Com01Def.Com01Err.Ok Then
+                PO_ErrMsg = "コミットに失敗しました。"
+                Exit Try
+            End If
             wStart = False
 
             wRtn = 0
@@ -1996,8 +1999,8 @@ Public Class FRM_M57_001
 
         Finally
 
-            ' A rollback happens only when the transaction was begun and the commit was not
-            ' reached, because wStart is cleared right after the commit.
+            ' A rollback happens only when the transaction was begun and not committed, because
+            ' wStart is cleared right after a successful commit.
             If wRtn <> 0 And wStart = True Then
                 Call m_clsBnrTanka.m_Com01.RollBack()
                 wStart = False
