@@ -377,11 +377,11 @@ Partial Public Class FRM_C15_001
             'その他の項目
             If SetKousinList_Sonota(PO_ErrMsg) < 0 Then Exit Try  '追加入金伝区
             ' The Tag must hold the loaded text. A Nothing Tag throws on Trim. Differences in
-            ' surrounding spaces do not count as a change, but the untrimmed text is what gets
+            ' surrounding spaces do not count as a change, and the trimmed text is what gets
             ' saved.
             If Trim(txtOpelogSaveMo.Text).Trim <> CType(txtOpelogSaveMo.Tag, String).Trim Then
                 TableName.Add("LOGSAVE_MONTH")
-                UnyoVal.Add(txtOpelogSaveMo.Text)
+                UnyoVal.Add(Trim(txtOpelogSaveMo.Text))
                 Call FK01_WriteOpeLog("設定", "設定後のログ保持期間: " & txtOpelogSaveMo.Text & "ヶ月")
             End If
             ' A failure here stops the save before anything is written to the database.
@@ -396,25 +396,25 @@ Partial Public Class FRM_C15_001
             '契約番号
             If Trim(txtWEB_REPORT_OP_KeiyakuId.Text).Trim <> CType(txtWEB_REPORT_OP_KeiyakuId.Tag, String).Trim Then
                 TableName.Add("WR_KEIYAKU_ID")
-                UnyoVal.Add(txtWEB_REPORT_OP_KeiyakuId.Text)
+                UnyoVal.Add(Trim(txtWEB_REPORT_OP_KeiyakuId.Text))
                 ReportCol.Add(Me.lblTitleWEB_REPORT_OP_KeiyakuId.Text & ": " & txtWEB_REPORT_OP_KeiyakuId.Text)
             End If
             'SQLサーバー名
             If Trim(txtWEB_REPORT_OP_ServerNm.Text).Trim <> CType(txtWEB_REPORT_OP_ServerNm.Tag, String).Trim Then
                 TableName.Add("WR_SERVER_NAME")
-                UnyoVal.Add(txtWEB_REPORT_OP_ServerNm.Text)
+                UnyoVal.Add(Trim(txtWEB_REPORT_OP_ServerNm.Text))
                 ReportCol.Add(Me.lblTitleWEB_REPORT_OP_ServerNm.Text & ": " & txtWEB_REPORT_OP_ServerNm.Text)
             End If
             'SQLデータベース名
             If Trim(txtWEB_REPORT_OP_DBNm.Text).Trim <> CType(txtWEB_REPORT_OP_DBNm.Tag, String).Trim Then
                 TableName.Add("WR_DB_NAME")
-                UnyoVal.Add(txtWEB_REPORT_OP_DBNm.Text)
+                UnyoVal.Add(Trim(txtWEB_REPORT_OP_DBNm.Text))
                 ReportCol.Add(Me.lblTitleWEB_REPORT_OP_DBNm.Text & ": " & txtWEB_REPORT_OP_DBNm.Text)
             End If
             'SQLログインID
             If Trim(txtWEB_REPORT_OP_DBUserNm.Text).Trim <> CType(txtWEB_REPORT_OP_DBUserNm.Tag, String).Trim Then
                 TableName.Add("WR_DB_USER_NAME")
-                UnyoVal.Add(txtWEB_REPORT_OP_DBUserNm.Text)
+                UnyoVal.Add(Trim(txtWEB_REPORT_OP_DBUserNm.Text))
                 ReportCol.Add(Me.lblTitleWEB_REPORT_OP_DBUserNm.Text & ": " & txtWEB_REPORT_OP_DBUserNm.Text)
             End If
 
