@@ -280,11 +280,13 @@ NEXT_LOOP:
 
             End With
 
-            'コントロールシートを非表示にする
-            spdMain.Sheets(0).Visible = False
+            If spdMain.Sheets.Count > 1 Then
+                'コントロールシートを非表示にする
+                spdMain.Sheets(0).Visible = False
 
-            '念のため一番最初のシートを選択状態に
-            spdMain.ActiveSheetIndex = 1
+                '念のため一番最初のシートを選択状態に
+                spdMain.ActiveSheetIndex = 1
+            End If
 
             '正常終了
             ShowData_S = 0
