@@ -1125,7 +1125,9 @@ Public Class FRM_DL03_001
 
             ' Uses the same key that InitPrinter reads, so the printer chosen here is preselected
             ' next time, including in immediate mode.
-            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, m_iniKeyPrinterNm, cboPrinter.SelectedItem.Text)
+            If cboPrinter.SelectedItem IsNot Nothing Then
+                Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, m_iniKeyPrinterNm, cboPrinter.SelectedItem.Text)
+            End If
 
             WriteIni = 0
         Catch ex As Exception
