@@ -59,6 +59,27 @@ Public Class M66Tests
     End Sub
 
     <Fact>
+    Public Sub A_component_ticked_for_deletion_and_entered_again_passes_the_save_check()
+        Using closer As Timer = ReportOutput.CloseMessageBoxes(), layout As New ProgramLayout("M66", "構成品登録"), f As New FRM_M66_001
+            f.Show()
+            Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+            f.txtKanseiHinCd.Text = "TK66A"
+            f.GetType().GetField("m_kanseiHinCd", flags).SetValue(f, "TK66A")
+            '1 行目の TK66B を削除に、2 行目に同じ TK66B を入れ直した(3 行目は入力用の空行)
+            With f.spdMeisai.ActiveSheet
+                .RowCount = 0
+                For i As Integer = 1 To 3
+                    Assert.Equal(0, CInt(f.GetType().GetMethod("SpdAddRow", flags).Invoke(f, Nothing)))
+                Next
+                .Cells(0, FRM_M66_001.enmCol.HinCd).Text = "TK66B"
+                .Cells(0, FRM_M66_001.enmCol.DelBtn).Value = True
+                .Cells(1, FRM_M66_001.enmCol.HinCd).Text = "TK66B"
+            End With
+            Assert.Equal(0, CInt(f.GetType().GetMethod("FncErrCheck_Kousin", flags).Invoke(f, Nothing)))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Update_with_a_counter_changed_by_another_terminal_is_refused()
         Dim msg As String = ""
         Dim hd As CLS_M66_Kousei.gtypKouseiHd = NewKousei()
