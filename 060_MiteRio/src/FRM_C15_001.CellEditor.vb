@@ -27,6 +27,7 @@ Partial Public Class FRM_C15_001
                 Call ShowSetumei(PI_Row, PI_Col)
             End If
             m_curEditor = Nothing
+            m_editorScrolledOut = False
             spdMain.ActiveSheet.SetActiveCell(PI_Row, PI_Col)
             spdMain.ShowActiveCell(FarPoint.Win.Spread.VerticalPosition.Nearest, FarPoint.Win.Spread.HorizontalPosition.Nearest)
             Call SetEditor()
@@ -98,6 +99,7 @@ Partial Public Class FRM_C15_001
         ' A cell scrolled out of view gives a rectangle at or left of or above the origin; hiding
         ' writes the edited value back first.
         If r.Left <= 0 Or r.Top <= 0 Then
+            If m_curEditor IsNot Nothing Then m_editorScrolledOut = True
             Call HideEditor(True)
         Else
             If m_curEditor Is Nothing Then

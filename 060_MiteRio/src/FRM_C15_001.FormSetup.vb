@@ -12,6 +12,7 @@ Partial Public Class FRM_C15_001
     'スプレッド定数
 
     Dim m_SpdMouseDownFlg As Boolean = False
+    Dim m_editorScrolledOut As Boolean = False    '編集中のセルがスクロールで隠れ、エディタを隠している
     Dim m_colorSelected As Color = Color.DarkSlateBlue
 
     Public Sub New()
@@ -477,7 +478,7 @@ Partial Public Class FRM_C15_001
     ''左スクロールが行われたときの処理
     Private Sub spdMain_LeftChange(sender As Object, e As FarPoint.Win.Spread.LeftChangeEventArgs) Handles spdMain.LeftChange, FpSpread1.LeftChange
         'エディタを表示中のとき、選択中のセル例のエディタを表示する
-        If Me.m_curEditor IsNot Nothing AndAlso m_curCol >= spdMain.ActiveSheet.FrozenColumnCount Then
+        If (Me.m_curEditor IsNot Nothing OrElse m_editorScrolledOut) AndAlso m_curCol >= spdMain.ActiveSheet.FrozenColumnCount Then
             ResizeEditor()
         End If
     End Sub
@@ -488,7 +489,7 @@ Partial Public Class FRM_C15_001
     ''上スクロールが行われたときの処理
     Private Sub spdMain_TopChange(sender As Object, e As FarPoint.Win.Spread.TopChangeEventArgs) Handles spdMain.TopChange, FpSpread1.TopChange
         'エディタを表示中のとき、選択中のセル例のエディタを表示する
-        If Me.m_curEditor IsNot Nothing AndAlso m_curRow >= spdMain.ActiveSheet.FrozenRowCount Then
+        If (Me.m_curEditor IsNot Nothing OrElse m_editorScrolledOut) AndAlso m_curRow >= spdMain.ActiveSheet.FrozenRowCount Then
             ResizeEditor()
         End If
     End Sub
