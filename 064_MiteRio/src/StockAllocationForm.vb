@@ -45,6 +45,7 @@ Public Class StockAllocationForm
     Private m_curCol As Integer        '選択列
     Private m_curEditor As Control     '現在エディット中のコントロール
     Private m_SpdMouseDownFlg As Boolean = False
+    Private m_editorScrolledOut As Boolean = False    '編集中のセルがスクロールで隠れ、エディタを隠している
     ''' <summary>
     ''' True once any row has changed since the last load. It drives the reload confirmation.
     ''' </summary>
@@ -257,7 +258,7 @@ Public Class StockAllocationForm
     ''========================================================================================
     Private Sub spd1_LeftChange(ByVal sender As Object, ByVal e As FarPoint.Win.Spread.LeftChangeEventArgs) Handles spdZaiko.LeftChange
         'スクロールする時もエディタを移動する
-        If m_curEditor IsNot Nothing Then
+        If m_curEditor IsNot Nothing OrElse m_editorScrolledOut Then
             ' Frozen columns do not move on a horizontal scroll, so the editor only needs moving
             ' for the scrollable columns.
             If m_curCol >= spdZaiko.ActiveSheet.FrozenColumnCount Then
@@ -285,7 +286,7 @@ Public Class StockAllocationForm
     ''========================================================================================
     Private Sub spd1_TopChange(ByVal sender As Object, ByVal e As FarPoint.Win.Spread.TopChangeEventArgs) Handles spdZaiko.TopChange
         'スクロールする時もエディタを移動する
-        If m_curEditor IsNot Nothing Then
+        If m_curEditor IsNot Nothing OrElse m_editorScrolledOut Then
             ' Frozen rows do not move on a vertical scroll, so the editor only needs moving for
             ' the scrollable rows.
             If m_curRow >= spdZaiko.ActiveSheet.FrozenRowCount Then
@@ -318,6 +319,7 @@ Public Class StockAllocationForm
 
             '新しいエディタ
             m_curEditor = Nothing
+            m_editorScrolledOut = False
 
             ' スプレッドのセル位置を移動
             spdZaiko.ActiveSheet.SetActiveCell(PI_Row, PI_Col)
@@ -384,6 +386,7 @@ Public Class StockAllocationForm
         ' reopens it.
         If r.Left <= 0 Or r.Top <= 0 Then
             'セルが見えてなかったら隠す
+            If m_curEditor IsNot Nothing Then m_editorScrolledOut = True
             Call HideEditor(True)
             Exit Sub
         ElseIf m_curEditor Is Nothing Then
