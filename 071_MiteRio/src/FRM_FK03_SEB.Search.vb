@@ -655,7 +655,7 @@ Partial Public Class FRM_FK03_SEB
                 ' A positive return means another terminal holds this PGID, and sUsrId names it. A
                 ' negative return exits without setting that message.
                 If nRtn > 0 Then
-                    m_sBgErrMsg = "他の端末で 『" & sUsrId & "』 が起動されているため、" & vbNewLine & _
+                    sMsg = "他の端末で 『" & sUsrId & "』 が起動されているため、" & vbNewLine & _
                               "この端末で 『整備参照』 を起動することはできません。"
                 End If
                 Exit Sub
