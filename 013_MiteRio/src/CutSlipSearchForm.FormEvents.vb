@@ -331,7 +331,7 @@ LABEL_MyInitialize_EXIT:
                 End If
 
             Case Keys.F10
-                If btnDenpyo.Enabled Then
+                If btnDenpyo.Enabled AndAlso m_InitialCond.CanUseDenpyoHyouji = True Then
                     e.Handled = True
                     btnDenpyo.Focus()
                     DenpyoHyouji()
