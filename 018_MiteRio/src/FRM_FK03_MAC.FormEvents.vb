@@ -329,7 +329,7 @@ Partial Public Class FRM_FK03_MAC
                     DispJoken2(Not m_IsDispJoken2)
                 End If
             Case Keys.F10     '伝票ボタン
-                If btnDenpyo.Enabled = True Then
+                If btnDenpyo.Enabled = True AndAlso m_InitialCond.CanUseDenpyoHyouji = True Then
                     e.Handled = True
                     btnDenpyo.Focus()
                     DenpyoHyouji()
