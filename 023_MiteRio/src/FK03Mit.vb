@@ -562,9 +562,13 @@ Public Module FK03Mit
 
         strSQL.AppendLine("ORDER BY ")
         ' Rows from both tables are interleaved: newest slip date first, then the highest data
-        ' number, then the latest maintenance time. GetOneDenpyoWithLog relies on this order when
-        ' it takes the first row.
-        strSQL.AppendLine(" MHA.DEN_YMD DESC, MHA.MDATA_NO DESC, MHA.MNT_YMD DESC ")
+        ' number, then the latest maintenance time. A read of one data number puts the last
+        ' update first; GetOneDenpyoWithLog takes the first row.
+        If PI_DataNo <> 0 Then
+            strSQL.AppendLine(" MHA.MNT_YMD DESC, MHA.DEN_YMD DESC, MHA.MDATA_NO DESC ")
+        Else
+            strSQL.AppendLine(" MHA.DEN_YMD DESC, MHA.MDATA_NO DESC, MHA.MNT_YMD DESC ")
+        End If
         Return strSQL.ToString
     End Function
 
