@@ -277,8 +277,8 @@ Err_Exit:
 
             '読込内容をStructureへ移し編集
             wDr = wDs.Tables(0).Rows(0)
-            ' Rows are sorted by DEN_YMD, DATA_NO and MNT_YMD, all descending. Row 0 is whichever
-            ' row, live or history, comes first in that order, and it need not be the live row.
+            ' Rows for one data number are sorted by MNT_YMD first, so row 0 is the last update,
+            ' live or history.
             Call SetToStruct(wDr, PO_Struct)
 
             '正常終了
@@ -571,8 +571,12 @@ Exit_Proc:
         sql += "ORDER BY "
         ' Order is newest slip date first, then highest DATA_NO, then latest maintenance. A live
         ' row and its history rows with the same DEN_YMD and DATA_NO therefore list the newest
-        ' change first.
-        sql += " NHA.DEN_YMD DESC, NHA.DATA_NO DESC, NHA.MNT_YMD DESC "
+        ' change first. A read of one data number puts the last update first.
+        If PI_DataNo <> 0 Then
+            sql += " NHA.MNT_YMD DESC, NHA.DEN_YMD DESC, NHA.DATA_NO DESC "
+        Else
+            sql += " NHA.DEN_YMD DESC, NHA.DATA_NO DESC, NHA.MNT_YMD DESC "
+        End If
 
         Return sql
 
