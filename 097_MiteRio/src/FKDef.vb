@@ -70,13 +70,11 @@ Public Module FKDef
     '金額
     Public Const GC_KIN_MAX As Decimal = 9999999999D
     ''' <summary>
-    ''' The minimum has nine digits while the maximum has ten, so the lowest amount in range is
-    ''' -999999999, not -9999999999. GC_KIN_MAX is above Int32.MaxValue (2147483647), which is why
-    ''' these limits are Decimal.
+    ''' GC_KIN_MAX is above Int32.MaxValue (2147483647), which is why these limits are Decimal.
     ''' </summary>
-    Public Const GC_KIN_MIN As Decimal = -999999999
+    Public Const GC_KIN_MIN As Decimal = -9999999999D
     ''' <summary>
-    ''' Ten digits, matching GC_KIN_MAX rather than GC_KIN_MIN.
+    ''' Ten digits, matching GC_KIN_MAX and GC_KIN_MIN.
     ''' </summary>
     Public Const GC_KIN_KETA_MAX As Integer = 10
 
