@@ -166,7 +166,7 @@ Partial Public Class CLS_M32_Toksk
                 strSQL.AppendLine(" TK.CHU_KET_MD = '" & Com06_ForSql(.ChuKetMd, False) & "' AND ")
             End If
             If .HonKetMd <> "" Then
-                strSQL.AppendLine(" TK.CHU_KET_MD = '" & Com06_ForSql(.HonKetMd, False) & "' AND ")
+                strSQL.AppendLine(" TK.HONKET_MD = '" & Com06_ForSql(.HonKetMd, False) & "' AND ")
             End If
             If .SekPrnFl <> enmFindSekPrnFl.All Then
                 strSQL.AppendLine(" TK.SEK_PRN_FL = " & CInt(.SekPrnFl) & " AND ")
