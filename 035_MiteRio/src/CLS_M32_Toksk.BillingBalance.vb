@@ -180,12 +180,13 @@ Partial Public Class CLS_M32_Toksk
             SQLStr &= " TRK_YMD, "
             SQLStr &= " MNT_YMD, "
             SQLStr &= "'" & Replace(FK01.gstrInpMan, "'", "''") & "'"
-            ' Company and billing code come from the arguments. The dates are copied from every
-            ' customer row whose SEQSK_CD is this code, and the columns not listed are left to the
-            ' table's defaults.
+            ' Company and billing code come from the arguments. The dates are copied from the
+            ' billing customer's own row, and the columns not listed are left to the table's
+            ' defaults.
             SQLStr &= "FROM M32_TOKSK "
             SQLStr &= "WHERE "
             SQLStr &= " KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "
+            SQLStr &= " TOKSK_CD = '" & Replace(PI_SeqskCd, "'", "''") & "' AND "
             SQLStr &= " SEQSK_CD = '" & Replace(PI_SeqskCd, "'", "''") & "' "
 
             CKRes = m_Com01.RunSql(SQLStr, RecCnt)

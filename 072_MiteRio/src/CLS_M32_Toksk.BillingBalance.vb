@@ -430,6 +430,7 @@ Partial Public Class CLS_M32_Toksk
 
             WW_SqlTxt += "FROM M32_TOKSK "
             WW_SqlTxt += "WHERE "
+            WW_SqlTxt += " TOKSK_CD = '" & Replace(PI_SeqskCd, "'", "''") & "' AND "
             WW_SqlTxt += " SEQSK_CD = '" & Replace(PI_SeqskCd, "'", "''") & "' AND "
             WW_SqlTxt += " KAISYA_CD = '" & gstrKaiCd & "' "
 
