@@ -746,6 +746,7 @@ Public Class CLS_M31_TokskBnr
 	''' <param name="PO_ErrMsg">エラーメッセージ格納用</param>
 	''' <returns>
 	''' 0:正常終了
+	''' 15:使用されている
 	''' 0以下:エラー
 	''' </returns>
 	''' <remarks>各マスタ、ファイルに削除しようとするコードの使用状況をチェックする。</remarks>
@@ -796,11 +797,12 @@ Public Class CLS_M31_TokskBnr
 				lds = New DataSet
 				lcom01err = m_Com01.ExecuteAdapter(strSQL, lds, "")
 
-				' Ok means at least one row references the code, so deletion is refused and -255
+				' Ok means at least one row references the code, so deletion is refused and 15
 				' is returned.
 				If lcom01err = Com01Def.Com01Err.Ok Then
 					'読み込めてしまった場合、使われているということだからエラー
 					PO_ErrMsg = "この得意先分類は" & strTblJID & "で使用されているため削除できません(得意先分類コード[" & PI_DelCd & "])"
+					FncDeleteCheck = 15
 					Exit Try
 				ElseIf lcom01err = Com01Def.Com01Err.Inv Then
 					'読めない場合はOK
