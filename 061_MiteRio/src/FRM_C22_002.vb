@@ -301,6 +301,7 @@ Public Class FRM_C22_002
 
         Dim RowNum As Integer = sht.ActiveRowIndex
         Dim msg As String = ""
+        Dim frm As FRM_C22_003 = Nothing
 
         Try
 
@@ -310,7 +311,7 @@ Public Class FRM_C22_002
                 Exit Sub
             End If
 
-            Dim frm As New FRM_C22_003
+            frm = New FRM_C22_003
 
             '変更する項目を選択させる
             If frm.ShowDialog() <> DialogResult.OK Then
@@ -344,6 +345,7 @@ Public Class FRM_C22_002
             Dim sf As StackFrame = New StackTrace().GetFrame(0)
             msg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod().ReflectedType.ToString() & vbCrLf & sf.GetMethod.Name
         Finally
+            If frm IsNot Nothing Then frm.Dispose()
             If (msg <> "") Then
                 MessageBox.Show(msg, "伝票データインポート", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
