@@ -315,6 +315,7 @@ Module MDL_C22_005
             If m_ImpWrnLst.Count > 0 Then
                 iRtn = 10
                 '警告ログ
+                m_ImpWrnLst.InsertRange(0, m_ImpErrLst)
                 If (MDL_C22_001.MakeErrLogFile(m_ImpWrnLst, PI_ErrLogFullPath) <> 0) Then
                     PO_ErrMsg = "取込データに警告がありましたが、" & Chr(13) & Chr(10) & _
                                 "エラーログを作成できませんでした。"
@@ -683,13 +684,13 @@ Module MDL_C22_005
                                 AddToImpErrLst(m_ImpDataErrLst, _
                                                 CInt(dtSoto.Rows(k).Item("RowIdxInTxtFile")), _
                                                 PO_sLineArray(CInt(dtSoto.Rows(k).Item("RowIdxInTxtFile")) - 1).ToString)
-                                GoTo NextLoop
                             End If
                         Next
 
                         If m_ImpDataErrLst.Count > 0 AndAlso m_joken.TorikomiErrType = enmTorikomiErrType.AllErr Then
                             GoTo NextLoop
                         End If
+                        GoTo NextLoop
                     End If
 
                     '出力リストに追加
