@@ -324,6 +324,7 @@ Module MDL_C22_002
                     If m_ImpWrnLst.Count > 0 Then
                         wkReturn = 10
 
+                        m_ImpWrnLst.InsertRange(0, m_ImpErrLst)
                         If MakeErrLogFile(m_ImpWrnLst, PI_ErrLogFullPath) <> 0 Then
                             PO_ErrMsg = "取込データに警告がありましたが、" & vbCrLf & _
                                         "エラーログを作成できませんでした。"
