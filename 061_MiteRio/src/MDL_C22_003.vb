@@ -292,6 +292,7 @@ Module MDL_C22_003
                 DataImportJyu = 10
                 ' Warnings are written to the same log path as errors. Because the slips are
                 ' already committed, the result stays 10 even if the log cannot be written.
+                m_ImpWrnLst.InsertRange(0, m_ImpErrLst)
                 If MakeErrLogFile(m_ImpWrnLst, PI_ErrLogFullPath) <> 0 Then
                     PO_ErrMsg = "取込データに警告がありましたが、" & vbCrLf & _
                                             "エラーログを作成できませんでした。"
