@@ -284,6 +284,7 @@ Module MDL_C22_004
                 RtnCode = 10
                 '警告があったが登録したとき
                 '警告メッセージがあればエラーログに記載する
+                m_ImpWrnLst.InsertRange(0, m_ImpErrLst)
                 If MakeErrLogFile(m_ImpWrnLst, PI_ErrLogFullPath) <> C_ERR_NONE Then
                     'エラーログを作成できませんでした
                     PO_ErrMsg = "取込データに警告がありましたが、" & vbCrLf & _
