@@ -337,6 +337,7 @@ Module MDL_C22_007
                 '警告がある場合、戻り値は警告
                 RtnVal = 10
                 'エラーログを作成
+                m_ImpWrnLst.InsertRange(0, m_ImpErrLst)
                 If MakeErrLogFile(m_ImpWrnLst, PI_ErrLogFullPath) <> 0 Then
                     'エラー概要を設定する
                     PO_ErrMsg = "取込データに警告がありましたが、" & vbNewLine & _
