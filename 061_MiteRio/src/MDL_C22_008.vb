@@ -332,6 +332,7 @@ Module MDL_C22_008
             If m_ImpWrnLst.Count > 0 Then
                 wFncRtn = 10
 
+                m_ImpWrnLst.InsertRange(0, m_ImpErrLst)
                 If MDL_C22_001.MakeErrLogFile(m_ImpWrnLst,
                                 PI_ErrLogFullPath) <> 0 Then
                     PO_ErrMsg = "取込データに警告がありましたが、" & vbCrLf &
