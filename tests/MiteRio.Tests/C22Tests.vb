@@ -316,4 +316,34 @@ Public Class C22Tests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub A_purchase_order_with_a_note_line_is_imported()
+        ClearLogs()
+        MDL_C22_Main.m_taisyo = MDL_C22_Main.enmTaisyo.Htu
+        FK01.gcnnMain.RunSql("UPDATE M42_SIRSK SET GENKAKE_FL = 1 WHERE KAISYA_CD = '0001' AND SIRSK_CD = '" & C_TOKSK & "'", 0)
+        Dim note As Dictionary(Of String, String) = Den(C_TOKSK, "090", "", "")
+        note("HIN_CD") = ""
+        Dim path As String = WriteCsv("htu", MDL_C22_001.m_Koumoku.Koumoku_Htu, {Den(C_TOKSK, "010", "2", "100"), note})
+        Dim rtn As Integer = MDL_C22_005.DataImportHtu(m_owner, path, True, LogPath("err.txt"), LogPath("imp_未処理伝票.txt"), LogPath("jikko.txt"),
+                                                        MDL_C22_Main.enmCharactorCode.utf8, ","c, New MDL_C22_Main.gtypSyoriCnt, m_msg, m_wrn)
+        Assert.True(rtn = 0, Why(rtn, m_msg))
+        Assert.Equal(1, Count("D21_HTU_HD", "SIRSK_CD"))
+    End Sub
+
+    <Fact>
+    Public Sub Receipts_in_a_confirmed_billing_period_go_whole_to_the_unprocessed_file()
+        ClearLogs()
+        MDL_C22_001.m_joken.TorikomiErrType = MDL_C22_001.enmTorikomiErrType.SeijoOnly
+        FK01.gcnnMain.RunSql("UPDATE M32_TOKSK SET SEIQ_KAKUTEI_YMD = '20991231' WHERE KAISYA_CD = '0001' AND TOKSK_CD = '" & C_TOKSK & "'", 0)
+        Dim sime As String = Format(New Date(Today.Year, Today.Month, 1).AddMonths(1).AddDays(-1), "yyyyMMdd")
+        Dim path As String = WriteCsv("nyk", MDL_C22_001.m_Koumoku.Koumoku_Nyk, {Slip("SEQSK_CD", C_TOKSK, "DENKU_CD", "610", "KIN", "10000", "SIME_YMD", sime),
+                                                                                  Slip("SEQSK_CD", C_TOKSK, "DENKU_CD", "610", "KIN", "2500", "SIME_YMD", sime)})
+        Dim cnt As New MDL_C22_Main.gtypSyoriCnt, msg As String = "", wrn As String = ""
+        Dim rtn As Integer = MDL_C22_007.DataImportNyk(m_owner, path, True, LogPath("err.txt"), LogPath("nyk_未処理伝票.txt"), LogPath("jikko.txt"),
+                                                        MDL_C22_Main.enmCharactorCode.utf8, ","c, cnt, msg, wrn)
+        Assert.True(rtn = -50, Why(rtn, msg))
+        Assert.Equal(0, Count("D71_NYUKN_HD", "TOKSK_CD"))
+        Assert.Equal(3, IO.File.ReadAllLines(LogPath("nyk_未処理伝票.txt")).Length)
+    End Sub
+
 End Class
