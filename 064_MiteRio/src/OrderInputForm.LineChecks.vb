@@ -194,6 +194,7 @@ Partial Public Class OrderInputForm
                     End With
 
                     '伝区の現掛区分に合っているかチェック
+                    If K >= 0 Then
                     Select Case m_DenkuJyu(K).GENKAKE_FL
                         Case FKDef.genmGenKakeFl.None
                         Case m_Target.GENKAKE_FL
@@ -204,6 +205,7 @@ Partial Public Class OrderInputForm
                             PO_ErrMsg = "この伝票の現掛区分では、伝区に「" & m_DenkuJyu(K).DENKU_RM & "」を指定することはできません。"
                             Exit Function
                     End Select
+                    End If
 
                     '受発注変換対応
                     Select Case Trim(m_JyuNew.Bd(i).DENKU_CD)
