@@ -147,7 +147,7 @@ Partial Public Class OrderInputForm
                             nRet = 100
                             PO_ErrMsg = "倉庫＝ " & PI_SoukoRm & " 、商品コード＝ " & PI_HinCd & " の商品の実在庫重量が、" & vbCrLf _
                                   & "最低在庫を割り込んでいます。" & vbCrLf _
-                                  & "（最新実在庫重量＝ " & strJituJur & " 、有効在庫重量＝ " & strJituJur & " ）"
+                                  & "（最新実在庫重量＝ " & strJituJur & " 、有効在庫重量＝ " & strYukoJur & " ）"
                             GoTo zaikoCheck2_End
                         End If
                     Else
@@ -157,7 +157,7 @@ Partial Public Class OrderInputForm
                             nRet = 100
                             PO_ErrMsg = "倉庫＝ " & PI_SoukoRm & " 、商品コード＝ " & PI_HinCd & " の商品の実在庫重量が、" & vbCrLf _
                                   & "0を割り込んでいます。" & vbCrLf _
-                                  & "（最新実在庫重量＝ " & strJituJur & " 、有効在庫重量＝ " & strJituJur & " ）"
+                                  & "（最新実在庫重量＝ " & strJituJur & " 、有効在庫重量＝ " & strYukoJur & " ）"
                             GoTo zaikoCheck2_End
                         End If
                     End If
@@ -198,7 +198,7 @@ Partial Public Class OrderInputForm
                             nRet = 100
                             PO_ErrMsg = "倉庫＝ " & PI_SoukoRm & " 、商品コード＝ " & PI_HinCd & " の商品の実在庫数量が、" & vbCrLf _
                                   & "最低在庫を割り込んでいます。" & vbCrLf _
-                                  & "（最新実在庫数量＝ " & strJituSur & " 、有効在庫数量＝ " & strJituSur & " ）"
+                                  & "（最新実在庫数量＝ " & strJituSur & " 、有効在庫数量＝ " & strYukoSur & " ）"
                             GoTo zaikoCheck2_End
                         End If
                     Else
@@ -208,7 +208,7 @@ Partial Public Class OrderInputForm
                             nRet = 100
                             PO_ErrMsg = "倉庫＝ " & PI_SoukoRm & " 、商品コード＝ " & PI_HinCd & " の商品の実在庫数量が、" & vbCrLf _
                                   & "0を割り込んでいます。" & vbCrLf _
-                                  & "（最新実在庫数量＝ " & strJituSur & " 、有効在庫数量＝ " & strJituSur & " ）"
+                                  & "（最新実在庫数量＝ " & strJituSur & " 、有効在庫数量＝ " & strYukoSur & " ）"
                             GoTo zaikoCheck2_End
                         End If
                     End If
