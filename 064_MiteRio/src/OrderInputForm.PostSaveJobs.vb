@@ -481,13 +481,13 @@ Partial Public Class OrderInputForm
                 End If
 
                 '起動
-                With Process.Start(m_BgKick.ExeFullPath, PL_ExeCmdLine)
+                Using wkProc As Process = Process.Start(m_BgKick.ExeFullPath, PL_ExeCmdLine)
                     m_BgKick.IsKickOk = True
                     ' The worker blocks here until the child program exits. RunWorkerCompleted,
                     ' and with it the next launch in the chain, therefore waits for the user to
                     ' close that program.
-                    .WaitForExit()
-                End With
+                    wkProc.WaitForExit()
+                End Using
 
                 m_BgKick.IsKickOk = False
                 m_BgKick.IsEntryOk = False
