@@ -137,6 +137,7 @@ Partial Public Class OrderInputForm
                     pr_JYU_SYUKKA_FL = SpdComm.GetCellValue_Integer(spd1_Main, pr_RowIdx + .Fld(58).Dan, .Fld(58).Retu)
 
                     ' 元データの出荷完了チェック用
+                    pr_JYU_SYUKKA_FL_OLD = Nothing
                     For i As Integer = 0 To m_JyuOld.Bd.Count - 1
                         If pr_JMEI_SEQ_Tmp = m_JyuOld.Bd(i).JMEI_SEQ Then
                             pr_JYU_SYUKKA_FL_OLD = m_JyuOld.Bd(i).SYUKKA_FL
@@ -359,13 +360,13 @@ Partial Public Class OrderInputForm
 
         Try
             ' ダイアログ表示
-            Dim pr_OFD As New OpenFileDialog()
+            Using pr_OFD As New OpenFileDialog()
             ' ファイル情報があればフォルダを表示
             If CStr(lblFilePath.Tag).Trim <> "" Then
                 Dim pr_InitialDirectory As String = ""
                 ' For a stored online document the tag holds a link, so the folder is taken from
                 ' the saved file path instead.
-                If CStr(lblFilePath.Tag).Trim.Substring(0, 8) = "https://" Then
+                If CStr(lblFilePath.Tag).Trim.StartsWith("https://", StringComparison.Ordinal) Then
                     pr_InitialDirectory = IO.Path.GetDirectoryName(m_JyuNew.FILE_PATH.Trim)
                 Else
                     pr_InitialDirectory = IO.Path.GetDirectoryName(CStr(lblFilePath.Tag).Trim)
@@ -416,6 +417,7 @@ Partial Public Class OrderInputForm
                 ChangeKosinBtnStateToCanUse()
 
             End If
+            End Using
         Catch ex As Exception
             Dim st As New StackTrace()
             Dim sf As StackFrame = st.GetFrame(0)
