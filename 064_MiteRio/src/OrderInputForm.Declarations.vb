@@ -724,6 +724,7 @@ Partial Public Class OrderInputForm
                 ' A return of 15 clears the fields without showing a message here.
                 If intRet <> 15 Then
                     MessageBox.Show(strErrMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    strErrMsg = ""
                 End If
             End If
 
