@@ -440,7 +440,7 @@ Partial Public Class OrderInputForm
             Select Case CType(Me.txtEditorStr_Nm.Tag, Integer)
                 Case 1
                     Select Case e.Result
-                        Case 0, 1, 2
+                        Case "0", "1", "2"
 
                         Case Else
                             e.Cancel = True
