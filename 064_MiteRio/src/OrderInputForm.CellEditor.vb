@@ -552,7 +552,7 @@ Partial Public Class OrderInputForm
 
             Dim w_DenkuKey As String = ""    '区分コード
 
-            Dim w_row As Integer = wCol
+            Dim w_row As Integer = m_curRow - (m_curRow Mod m_SpdInfo.DanSuu)
 
             'キーとなる列
 
