@@ -393,6 +393,7 @@ Public Class SalesUnitPriceForm
             PO_ErrMsg = ex.Message & ControlChars.CrLf & ControlChars.CrLf _
                         & st.GetMethod().ReflectedType.ToString & ControlChars.CrLf _
                         & st.GetMethod().Name
+            Return -255
         End Try
         Exit Function
 
