@@ -1080,6 +1080,7 @@ Public Class StockAllocationForm
             End If
 
         Catch ex As Exception
+            intRet = -1
             Dim st As New StackTrace()
             Dim sf As StackFrame = st.GetFrame(0)
             PO_ErrMsg = ex.Message + vbCrLf + vbCrLf + sf.GetMethod.ReflectedType.ToString + vbCrLf + sf.GetMethod.Name
