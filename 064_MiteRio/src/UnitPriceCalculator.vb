@@ -3450,6 +3450,7 @@ Proc_Exit:
                 LW_Sql.AppendLine("EXT.JUR_WARI_FL, ")
                 LW_Sql.AppendLine("EXT.JUR_DEC ")
                 LW_Sql.AppendLine("FROM ( ")
+                LW_Sql.AppendLine("SELECT * FROM ( ")
                 LW_Sql.AppendLine("SELECT TOP 1  ")
                 LW_Sql.AppendLine("KOUSYU_CD, SUR_WARI_FL, SUR_DEC, JUR_WARI_FL, JUR_DEC  ")
                 LW_Sql.AppendLine("FROM " & LW_MstName & "")
@@ -3459,8 +3460,9 @@ Proc_Exit:
                 ' bands 100, 200 and 300, a size of 150 takes the 200 band.
                 LW_Sql.AppendLine("TO_SUNPOU >= " & LW_Sunpou & " AND")
                 LW_Sql.AppendLine("KAISYA_CD = '" & SqlText(gstrKaiCd) & "' ")
-                LW_Sql.AppendLine("ORDER BY TO_SUNPOU  ")
+                LW_Sql.AppendLine("ORDER BY TO_SUNPOU) AS EXT_KOUSYU ")
                 LW_Sql.AppendLine("UNION ALL")
+                LW_Sql.AppendLine("SELECT * FROM ( ")
                 LW_Sql.AppendLine("SELECT TOP 1  ")
                 LW_Sql.AppendLine("KOUSYU_CD, SUR_WARI_FL, SUR_DEC, JUR_WARI_FL, JUR_DEC  ")
                 LW_Sql.AppendLine("FROM " & LW_MstName & "")
@@ -3468,7 +3470,7 @@ Proc_Exit:
                 LW_Sql.AppendLine("KOUSYU_CD = '' AND")
                 LW_Sql.AppendLine("TO_SUNPOU >= " & LW_Sunpou & " AND")
                 LW_Sql.AppendLine("KAISYA_CD = '" & SqlText(gstrKaiCd) & "' ")
-                LW_Sql.AppendLine("ORDER BY TO_SUNPOU  ")
+                LW_Sql.AppendLine("ORDER BY TO_SUNPOU) AS EXT_ALL ")
                 LW_Sql.AppendLine(") AS EXT")
                 ' An empty string sorts lowest, so DESC puts the row for this steel grade ahead of
                 ' the row with an empty KOUSYU_CD. The empty-code row is used only when no
