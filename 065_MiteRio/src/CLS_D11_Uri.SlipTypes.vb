@@ -752,6 +752,7 @@ Partial Public Class CLS_D11_Uri
             KAZEI_RM = ""                                   '課税区分名(X32)
             SIRSK_RM = ""                                   '仕入先名(X32)
             Hin_JIGYOU_CD = ""                              '事業種コード（品名Mより）
+            Hin_JUR_HSU_FL = Nothing                        '重量端数処理(出荷区分)(X01)
             Hin_KAZEI_URICD = ""                            '課税区分_売上
             Hin_KAZEI_SIRCD = ""                            '課税区分_仕入
             Hin_SUR_HGEN_TNK_NUKI = 0                       '数量按分単価(S９.2)
