@@ -78,11 +78,13 @@ Partial Public Class CLS_D11_Uri
                             ' False is passed so the slip routine never commits on its own. The
                             ' whole list commits or rolls back together below.
                             w_Ret = InsertOneDenpyo_IkkatuZei(PI_HdList(ii), PI_MntYmd, False, PO_ErrMsg, PO_SaiWrnMsg)
+                            If w_Ret = -150 OrElse w_Ret = -100 Then WriteFromList_test = w_Ret
                             If w_Ret <> 0 Then
                                 GoTo WriteFromList_EXIT
                             End If
                         Else
                             w_Ret = InsertOneDenpyo(PI_HdList(ii), PI_MntYmd, False, PO_ErrMsg, PO_SaiWrnMsg, PI_AutoUpdate_JyuSyukkaFl)
+                            If w_Ret = -150 OrElse w_Ret = -100 Then WriteFromList_test = w_Ret
                             If w_Ret <> 0 Then
                                 GoTo WriteFromList_EXIT
                             End If
