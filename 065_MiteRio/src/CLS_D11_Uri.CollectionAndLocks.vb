@@ -362,7 +362,7 @@ Partial Public Class CLS_D11_Uri
                             'すでに締め済み
                             rtn = -200
                             PO_ErrMsg = CStr(retDs.Tables(0).Rows(0)("TOKSK_RM")).Trim &
-                                        " [" & PI_TokskCd & "]　は " & Com06_DayFmt(denSimeYmd) & " で請求確定済みです。" & vbCrLf &
+                                        " [" & PI_TokskCd & "]　は " & Com06_DayFmt(kakuteiYmd) & " で請求確定済みです。" & vbCrLf &
                                         "請求締切日が " & Com06_DayFmt(denSimeYmd) & " の伝票は登録できません"
                             Exit Try
                         End If
