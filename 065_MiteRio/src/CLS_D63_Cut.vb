@@ -903,6 +903,7 @@ Public Class CLS_D63_Cut
                         ' Only the update and delete branches pass -100/-150 up. Any failure of
                         ' the add branch returns -255, with the message in PO_ErrMsg.
                         If ret <> 0 Then Exit Function
+                        Exit For
 
                     Case enmKouSiji.Upd
 
@@ -921,15 +922,28 @@ Public Class CLS_D63_Cut
                         ElseIf ret <> 0 Then
                             Exit Function
                         End If
+                        Exit For
 
 
                     Case enmKouSiji.Del
 
+                        ' While other rows are not marked Del, the slip stays and UpdateOneDenpyo
+                        ' deletes this line.
+                        If PI_List.Exists(Function(r As gtypCut) r.KousinSiji <> enmKouSiji.Del) Then
+                            ret = UpdateOneDenpyo(PI_List,
+                                                  PI_ListKanseiDelinfo,
+                                                  PI_MntYmd,
+                                                  False,
+                                                  PO_ErrMsg,
+                                                  PI_AutoUpdate_JyuSyukkaFl,
+                                                  True)
+                        Else
                         ret = DeleteOneDenpyo(PI_List,
                                               PI_MntYmd,
                                               False,
                                               PO_ErrMsg,
                                               PI_AutoUpdate_JyuSyukkaFl)
+                        End If
 
                         If ret = -150 _
                            OrElse ret = -100 Then
@@ -938,6 +952,7 @@ Public Class CLS_D63_Cut
                         ElseIf ret <> 0 Then
                             Exit Function
                         End If
+                        Exit For
                 End Select
 
             Next
@@ -1365,6 +1380,7 @@ Public Class CLS_D63_Cut
             '明細数分の更新
             For iCycling As Integer = 0 To PI_List.Count - 1
                 Rec = PI_List(iCycling)
+                Rec.Max_CNTER = PI_List(0).Max_CNTER
 
                 '完成アイテムの削除情報から、処理する明細を除く
                 For iDel As Integer = 0 To PI_ListKanseiDelinfo.Count - 1
@@ -1577,6 +1593,13 @@ Public Class CLS_D63_Cut
             Select Case retc
                 Case Com01Def.Com01Err.Ok
                     'OK
+                    If IsDBNull(ds.Tables(0).Rows(0).Item("MAX_CNTER")) Then
+                        Lock_D63_CUT = -150
+                        'データがない場合
+                        PO_ErrMsg = "対象の切断データは他端末もしくは自端末により削除されています。" + vbCrLf +
+                                    "(切断データヘッダ　データNo[" & CStr(PI_DataNo) & "])"
+                        Exit Function
+                    End If
                     If PI_OldCnter <> -1 Then
                         ' Every write of a cut row stores CNTER = Max_CNTER + 1, so any write
                         ' since the read raises MAX(CNTER). Example: the slip is read with a
