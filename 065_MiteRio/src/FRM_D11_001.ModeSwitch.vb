@@ -384,6 +384,12 @@ Partial Public Class FRM_D11_001
 
                         lblInpKinSum_Title.Visible = True
                         lblInpKinSum.Visible = True
+                        ' The tax total shows again for the tax modes that SubModeAdd_2 and
+                        ' SubModeEdit_2 show it for.
+                        lblZeiSum_Title.Visible = (m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.DenSoto OrElse
+                                                   m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.DenMeisaiSoto OrElse
+                                                   m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.DenUti)
+                        txtZeiSum.Visible = lblZeiSum_Title.Visible
                     End If
 
                     If m_GamenKyoka.EditValue = False OrElse
