@@ -373,12 +373,12 @@ Partial Public Class FRM_D11_001
                                             '   それ以外の時
                                             ' 　→ 数量の在庫単価を初期表示する
                                             If tmpUriBd.G_TANKA_KBN = "K" Then
-                                                ' This takes the master stock unit price as stored,
-                                                ' without the DenUti conversion that produced
+                                                ' This takes the stock unit price after the
+                                                ' DenUti conversion that produced
                                                 ' JurZaikoTnk and SurZaikoTnk above.
-                                                tmpUriBd.GENTANKA = tmpUriBd.Hin_JUR_ZAI_TNK
+                                                tmpUriBd.GENTANKA = tmpUriBd.JurZaikoTnk
                                             Else
-                                                tmpUriBd.GENTANKA = tmpUriBd.Hin_SUR_ZAI_TNK
+                                                tmpUriBd.GENTANKA = tmpUriBd.SurZaikoTnk
                                             End If
 
                                     End Select
