@@ -174,6 +174,8 @@ Partial Public Class FRM_D11_001
                     decJyutyuJur = SpdComm.GetCellValue_Decimal(spd1_Main, iRow + .Fld(63).Dan, .Fld(63).Retu)
 
                     iZaiKouniRen = SpdComm.GetCellValue_Integer(spd1_Main, iRow + .Fld(57).Dan, .Fld(57).Retu)
+                    '数量管理区分
+                    emKanriKbn = SpdComm.GetCellValue_Integer(spd1_Main, iRow + .Fld(69).Dan, .Fld(69).Retu)
                     '累積納品数員数
                     decNyukaSumInsu = SpdComm.GetCellValue_Decimal(spd1_Main, iRow + .Fld(58).Dan, .Fld(58).Retu)
                     '累積納品数重量
