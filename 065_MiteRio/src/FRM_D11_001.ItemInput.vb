@@ -103,7 +103,7 @@ Partial Public Class FRM_D11_001
                 AutoCalc_TaniJur(PI_HinStruct.SUNPOU_1, PI_HinStruct.SUNPOU_2, PI_HinStruct.SUNPOU_3, PI_HinStruct.SUNPOU_4, PI_HinStruct.HIJYU, PI_HinStruct.METUKE, 0, PI_HinStruct.JUR_KEI_FL, PI_HinStruct.LOT_FL, PI_HinStruct.TANI_JUR)
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TANI_JUR).Dan, .Fld(fldId.TANI_JUR).Retu, PI_HinStruct.TANI_JUR)   '単位重量
                 ' The weight is computed from the quantity after the slip sign has been applied.
-                AutoCalc_Jur(PI_HinStruct.JUR_KEI_FL, WW_JuVal, PI_HinStruct.SUNPOU_4, WW_SuVal, PI_HinStruct.JUR_HSU_FL, WW_Jur)
+                AutoCalc_Jur(PI_HinStruct.JUR_KEI_FL, PI_HinStruct.TANI_JUR, PI_HinStruct.SUNPOU_4, WW_SuVal, PI_HinStruct.JUR_HSU_FL, WW_Jur)
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.JUR).Dan, .Fld(fldId.JUR).Retu, WW_Jur)   '重量
                 '重量端数処理
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HYOJUN_BUNRYO).Dan, .Fld(fldId.HYOJUN_BUNRYO).Retu, 0)
