@@ -141,7 +141,7 @@ Partial Public Class FRM_D11_001
                     _SyukkaFlLvl = CType(SpdComm.GetCellValue_Decimal(spd1_Main, (I + .Fld(fldId.SYUKKA_FL).Dan), .Fld(fldId.SYUKKA_FL).Retu), FKDef.genmSyukkaFl)
 
                     '出荷済(発送済)フラグの取得
-                    Dim strSyukkaFl As FKDef.genmSyukkaFl
+                    Dim strSyukkaFl As FKDef.genmSyukkaFl = Nothing
 
 
                     ' The shipped state comes only from a pre-edit line whose data number and line
