@@ -242,6 +242,7 @@ Partial Public Class FRM_D11_001
 
 
                     '変更前の売上データで同じ行を探し、出荷ﾌﾗｸﾞの値による影響を加算
+                    emSyukkaFl = Nothing
                     For jj = 0 To m_UriOld.Bd.Count - 1
                         ' emSyukkaFl is the ship flag of the matching line in the slip as it stood
                         ' before editing, matched on fields 43 and 45 against JDATA_NO and
