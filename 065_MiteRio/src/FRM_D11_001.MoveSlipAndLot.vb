@@ -318,6 +318,7 @@ Partial Public Class FRM_D11_001
                 ' A return of 15 clears the header without a warning here.
                 If IntRet <> 15 Then
                     MessageBox.Show(strMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                    strMsg = ""
                 End If
             End If
             txtDenNo.Modified = False
