@@ -487,7 +487,7 @@ Partial Public Class FRM_D11_001
                                 ' 1200, and with -1 it gives -1200.
                                 cKihonTanka = Math.Abs(cKihonTanka) * Me.m_DenkuUri(intDenkuIdx).TANKA_FUGO
                                 '前回と異なっていれば設定する
-                                If Me.txtEditorNum.Value.Value <> cKihonTanka Then
+                                If Not Me.txtEditorNum.Value.HasValue OrElse Me.txtEditorNum.Value.Value <> cKihonTanka Then
                                     With Me.txtEditorNum
 
 
@@ -527,7 +527,7 @@ Partial Public Class FRM_D11_001
                             If FK18Uri.ShowSansyo(infoFK18, Me, cKihonTanka) = C_NORMAL Then
                                 ' Same sign rule as the F4 path.
                                 cKihonTanka = Math.Abs(cKihonTanka) * Me.m_DenkuUri(intDenkuIdx).TANKA_FUGO
-                                If Me.txtEditorNum.Value.Value <> cKihonTanka Then
+                                If Not Me.txtEditorNum.Value.HasValue OrElse Me.txtEditorNum.Value.Value <> cKihonTanka Then
                                     With Me.txtEditorNum
 
 
