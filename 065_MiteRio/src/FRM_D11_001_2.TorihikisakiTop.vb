@@ -406,6 +406,7 @@ Partial Public Class FRM_D11_001
             ' tells AfterBgwKick that the launch succeeded.
             m_BgKick.IsKickOk = True
             hProc.WaitForExit()
+            hProc.Dispose()
             m_BgKick.IsKickOk = False
             m_BgKick.IsEntryOk = False
         Catch ex As Exception
@@ -762,6 +763,9 @@ CHECK_END:
         Catch ex As Exception
             Dim st As New StackTrace()
             Dim sf As StackFrame = st.GetFrame(0)
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & _
+                        sf.GetMethod().ReflectedType.ToString() & vbCrLf & _
+                        sf.GetMethod().Name
 
         Finally
             Try
