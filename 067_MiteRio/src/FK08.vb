@@ -1628,11 +1628,11 @@ USE_LASTTANKA_EXIT:
 
                 Case Com01Def.Com01Err.Inv
                     ret = 15
-                    Exit Function
+                    Return ret
 
                 Case Else
                     PO_ErrMsg = "得意先別商品単価マスタの読み込みに失敗しました。"
-                    Exit Function
+                    Return ret
 
             End Select
 
@@ -1772,11 +1772,11 @@ USE_LASTTANKA_EXIT:
 
                 Case Com01Def.Com01Err.Inv
                     ret = 15
-                    Exit Function
+                    Return ret
 
                 Case Else
                     PO_ErrMsg = "得意先納入先商品数量別単価マスタの読み込みに失敗しました。"
-                    Exit Function
+                    Return ret
 
             End Select
 
@@ -2352,11 +2352,11 @@ USE_LASTTANKA_EXIT:
 
                 Case Com01Def.Com01Err.Inv
                     ret = 15
-                    Exit Function
+                    Return ret
 
                 Case Else
                     PO_ErrMsg = "仕入先別商品単価マスタの読み込みに失敗しました。"
-                    Exit Function
+                    Return ret
 
             End Select
 
@@ -2472,11 +2472,11 @@ USE_LASTTANKA_EXIT:
 
                 Case Com01Def.Com01Err.Inv
                     ret = 15
-                    Exit Function
+                    Return ret
 
                 Case Else
                     PO_ErrMsg = "鋼種形状寸法別単価の読み込みに失敗しました。"
-                    Exit Function
+                    Return ret
 
             End Select
 
@@ -2550,11 +2550,11 @@ USE_LASTTANKA_EXIT:
 
                 Case Com01Def.Com01Err.Inv
                     ret = 15
-                    Exit Function
+                    Return ret
 
                 Case Else
                     PO_ErrMsg = "商品分類マスタの読み込みに失敗しました。"
-                    Exit Function
+                    Return ret
 
             End Select
 
@@ -2707,7 +2707,7 @@ USE_LASTTANKA_EXIT:
 
                     Case Else
                         PO_ErrMsg = "エキストラマスタの読み込みに失敗しました。"
-                        Exit Function
+                        Return ret
 
                 End Select
 
