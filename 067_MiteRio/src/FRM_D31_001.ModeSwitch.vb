@@ -369,7 +369,7 @@ Partial Public Class FRM_D31_001
 
                     txtSirskCd.Enabled = True                                                                           '仕入先コードは常に有効
                     txtSirskCd.ReadOnly = True
-                    If Not (PI_Mode = MyMode.Delete_2) Then
+                    If Not (PI_Mode = MyMode.QuickDeleteWithAutoUnload) Then
                         txtSirskNm1.Enabled = True
                         txtSirskNm1.ReadOnly = False
                         txtSirskNm2.Enabled = True
