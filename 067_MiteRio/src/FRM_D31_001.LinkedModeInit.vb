@@ -812,7 +812,7 @@ Partial Public Class FRM_D31_001
                     If lngRtn = Com01Def.C_ERR_NODATA Then
                         PO_ErrMsg = "システムエラーです。" &
                                     ControlChars.CrLf & ControlChars.CrLf &
-                                    "指定発注伝票の仕入先コード（" & m_SirNew.SIRSK_CD & "）が仕入先マスタから削除されているため、" &
+                                    "指定発注伝票の仕入先コード（" & wkHtu.SIRSK_CD & "）が仕入先マスタから削除されているため、" &
                                     ControlChars.CrLf &
                                     "処理を続行できません"
                     End If
