@@ -296,13 +296,11 @@ Partial Public Class FRM_D31_001
 					' row that matches both blocks adds both an own and a partner remainder row.
 					If blJogai Then
 						If MeiSeq <> 0 Then
-							' Excluded rows add their key to the own-order list here as well, so
-							' one row can add the same key twice when its date is also within the
-							' base date.
+							' Excluded rows add their key to the partner list here.
 							wJogaiHtuMeisai.Initialize()
 							wJogaiHtuMeisai.DATA_NO = Sir_DataNo
 							wJogaiHtuMeisai.MEI_SEQ = Sir_MeiSeq
-							PO_JogaiHtuMeisai.Add(wJogaiHtuMeisai)
+							PO_JogaiSouHtuMeisai.Add(wJogaiHtuMeisai)
 
 							'前処理の数量によって入荷状態を訂正
 							'-----------------------------------
