@@ -334,10 +334,10 @@ Partial Public Class FRM_D31_001
 
                                         drSir("Old_INSU") = 0
                                         drSir("Old_JUR") = 0
-                                        ' Unlike existing-lot lines, a new-lot line stores its
-                                        ' quantities with the sign reversed.
-                                        drSir("New_INSU") = insuSu * -1
-                                        drSir("New_JUR") = jur * -1
+                                        ' Like existing-lot lines, a new-lot line stores its
+                                        ' quantities as entered.
+                                        drSir("New_INSU") = insuSu
+                                        drSir("New_JUR") = jur
 
                                         TbNyuusyukkinLotCalc.Rows.Add(drSir)
 
