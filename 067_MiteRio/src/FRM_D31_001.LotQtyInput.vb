@@ -196,9 +196,12 @@ Partial Public Class FRM_D31_001
                                 SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(25).Dan,
                                                            m_SpdInfo.Fld(25).Retu, m_MeisaiInput_LotNo.LOT_RENBAN, True)
 
-                                ' The value written here is still the one read from the row on
-                                ' entry. AutoCalc_TaniJur in this branch runs only after the price
-                                ' recalculation.
+                                '再計算
+                                AutoCalc_TaniJur(m_MeisaiInput_LotNo.SUNPOU_1, m_MeisaiInput_LotNo.SUNPOU_2, m_MeisaiInput_LotNo.SUNPOU_3, m_MeisaiInput_LotNo.SUNPOU_4,
+                                                WW_Sunpou1, WW_Sunpou2, m_MeisaiInput_LotNo.LOT_RENBAN, WW_Keta_Kbn, WW_Com_Lot_Hsu, WW_Tan_Jur)
+
+                                ' The value written here is the one AutoCalc_TaniJur has just
+                                ' computed for the picked lot.
                                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(19).Dan,
                                                              m_SpdInfo.Fld(19).Retu, WW_Tan_Jur, True)
                                 '単位重量(数量)が変わるので、単位重量から変わる項目を再計算
@@ -214,10 +217,6 @@ Partial Public Class FRM_D31_001
                                 End If
 
                                 SpdInput_On_Tanka(PI_FirstRow, True)
-
-                                '再計算
-                                AutoCalc_TaniJur(m_MeisaiInput_LotNo.SUNPOU_1, m_MeisaiInput_LotNo.SUNPOU_2, m_MeisaiInput_LotNo.SUNPOU_3, m_MeisaiInput_LotNo.SUNPOU_4,
-                                                WW_Sunpou1, WW_Sunpou2, WW_Lot_Hsu, WW_Keta_Kbn, WW_Com_Lot_Hsu, WW_Tan_Jur)
 
                                 '原価単価処理用
                                 CellUpdateFromEditor(Nothing)
