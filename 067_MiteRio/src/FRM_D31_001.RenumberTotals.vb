@@ -100,6 +100,11 @@ Partial Public Class FRM_D31_001
 
 			I_Row_LastData = (spd1_Main.RowCount - 1)   'NOTE:データが入っている最終行
 
+			If m_GamenKyoka.RowAdd = True Then
+				'行追加可能な場合は、一番下の行は追加用の行なので対象としない
+				I_Row_LastData = I_Row_LastData - m_SpdInfo.DanSuu
+			End If
+
 			With m_SpdInfo  'NOTE:Spread情報
 
 				For I_Row = 0 To I_Row_LastData - .DanSuu + 1 Step .DanSuu
