@@ -144,11 +144,11 @@ Partial Public Class FRM_D31_001
                     wkHeader.CNTER = -1
                     wkHeader.KousinSiji = CLS_D31_Sir.enmKouSiji.Upd    '2016/06/22 Ins
 
+                    m_SirNew.Bd.Add(wkHeader)   '2013/04/11 ステップフォールスルーのため最終行削除し追加  
+
                 Next
 
             End With
-
-            m_SirNew.Bd.Add(wkHeader)   '2013/04/11 ステップフォールスルーのため最終行削除し追加  
 
             ' Reached only when every row was read without error.
             RtnCode = 0
