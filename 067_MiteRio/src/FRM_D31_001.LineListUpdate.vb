@@ -231,10 +231,13 @@ Partial Public Class FRM_D31_001
                                                     End If
                                                 End If
                                             Else
-                                                ' No flag is checked in this branch, so every
-                                                ' matching line of the group receives HasuuZei.
-                                                arrSirBd.ZEIOFF -= g_TotalByZeirit(ii).HasuuZei
-                                                arrSirBd.ZEI += g_TotalByZeirit(ii).HasuuZei
+                                                ' Only the first matching line of the group
+                                                ' receives HasuuZei.
+                                                If blnSyokeihiHasuuZeiCalcSts = False Then
+                                                    arrSirBd.ZEIOFF -= g_TotalByZeirit(ii).HasuuZei
+                                                    arrSirBd.ZEI += g_TotalByZeirit(ii).HasuuZei
+                                                    blnSyokeihiHasuuZeiCalcSts = True
+                                                End If
                                                 arrSirBd.IKKATUZEI = arrSirBd.ZEI
                                             End If
                                         Else
