@@ -218,7 +218,7 @@ Partial Public Class FRM_D31_001
                             SubWRUpdateDencho(DataInfo, True, P_RET)
                         End If
 
-                    Case bgKousinType.DataUpdate
+                    Case bgKousinType.DataUpdate, bgKousinType.DataUpdate_IkkatuZei
                         ' The file change or clear check is tested first. A cleared file
                         ' invalidates the published ledger even when the upload box is checked. If
                         ' nothing changed and the box is unchecked, no call is made and P_RET
@@ -238,7 +238,7 @@ Partial Public Class FRM_D31_001
                             SubWRUpdateDencho(DataInfo, True, P_RET)
                         End If
 
-                    Case bgKousinType.DataDelete
+                    Case bgKousinType.DataDelete, bgKousinType.DataDelete_IkkatuZei
                         SubWRUpdateDencho(DataInfo, False, P_RET)
                 End Select
 
@@ -467,6 +467,7 @@ Partial Public Class FRM_D31_001
 
             '終わるまで待機
             p.WaitForExit()
+            p.Dispose()
             m_BgKick.IsKickOk = False
 
             m_BgKick.IsEntryOk = False
@@ -780,6 +781,9 @@ Partial Public Class FRM_D31_001
         Catch ex As Exception
 
             Dim st As New StackTrace(0)
+            PO_ErrMsg = ex.Message & ControlChars.CrLf & ControlChars.CrLf _
+                        & st.GetFrame(0).GetMethod.ReflectedType.ToString & ControlChars.CrLf _
+                        & st.GetFrame(0).GetMethod.Name
         Finally
             Try
                 If dstRtn IsNot Nothing Then
