@@ -133,6 +133,7 @@ Partial Public Class FRM_D31_001
             End If
 
         Catch ex As Exception
+            Me.Cursor = Cursors.Default
             Dim st As StackFrame = New StackTrace().GetFrame(0)
             WK_MSG = ex.Message + ControlChars.CrLf + ControlChars.CrLf _
                 + st.GetMethod().ReflectedType.ToString + ControlChars.CrLf + st.GetMethod().Name
