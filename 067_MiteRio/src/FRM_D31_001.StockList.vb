@@ -157,6 +157,7 @@ Partial Public Class FRM_D31_001
 
                     ' The saved detail is matched by data number and sequence. The first match
                     ' wins.
+                    strNYUUKA_FL_Old = Nothing
                     For i = 0 To m_SirOld.Bd.Count - 1
                         If intjDATA_NO = m_SirOld.Bd(i).HDATA_NO Then
                             If intjMEI_SEQ = m_SirOld.Bd(i).HMEI_SEQ Then
