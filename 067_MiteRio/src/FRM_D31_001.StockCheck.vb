@@ -59,6 +59,7 @@ Partial Public Class FRM_D31_001
         Dim strJISSEKI_TANTOUSYA_CD As String       '確認用,状態
         Dim lngHIN_CD As Boolean                  '確認用,削除ﾌﾗｸﾞ
         Dim strKEY_RIREKI_NO As String             '確認用,在庫確認印字
+        Dim strKEY_SOUKO_CD As String              '確認用,倉庫ｺｰﾄﾞ
         Dim decKEY_SUNPOU_1 As Decimal               '確認用,在庫確認印字
         Dim decKEY_SUNPOU_2 As Decimal               '確認用,在庫確認印字
         Dim decKEY_SUNPOU_3 As Decimal               '確認用,在庫確認印字
@@ -232,7 +233,7 @@ Partial Public Class FRM_D31_001
                     lngHIN_CD = SpdComm.GetCellValue_Boolean(spd1_Main, j + m_SpdInfo.Fld(0).Dan, m_SpdInfo.Fld(0).Retu)
                     strJISSEKI_TANTOUSYA_CD = SpdComm.GetCellValue_String(spd1_Main, j + m_SpdInfo.Fld(48).Dan, m_SpdInfo.Fld(48).Retu)
                     strKEY_RIREKI_NO = SpdComm.GetCellValue_String(spd1_Main, j + m_SpdInfo.Fld(4).Dan, m_SpdInfo.Fld(4).Retu)
-                    SpdComm.GetCellValue_String(spd1_Main, j + m_SpdInfo.Fld(22).Dan, m_SpdInfo.Fld(22).Retu)
+                    strKEY_SOUKO_CD = SpdComm.GetCellValue_String(spd1_Main, j + m_SpdInfo.Fld(22).Dan, m_SpdInfo.Fld(22).Retu).Trim
                     decKEY_SUNPOU_1 = SpdComm.GetCellValue_Decimal(spd1_Main, j + m_SpdInfo.Fld(7).Dan, m_SpdInfo.Fld(7).Retu)
                     decKEY_SUNPOU_2 = SpdComm.GetCellValue_Decimal(spd1_Main, j + m_SpdInfo.Fld(10).Dan, m_SpdInfo.Fld(10).Retu)
                     decKEY_SUNPOU_3 = SpdComm.GetCellValue_Decimal(spd1_Main, j + m_SpdInfo.Fld(13).Dan, m_SpdInfo.Fld(13).Retu)
@@ -242,6 +243,7 @@ Partial Public Class FRM_D31_001
                     bytSprNyuukaFl = CType(SpdComm.GetCellValue_Decimal(spd1_Main, j + m_SpdInfo.Fld(79).Dan, m_SpdInfo.Fld(79).Retu), FKDef.genmNyuukaFl)
 
                     ' 編集修正の場合,HDATA_NO,HMEI_SEQ をもとに前回値の入荷ﾌﾗｸﾞを探す
+                    bytNyuukaFl = Nothing
                     For k As Integer = 0 To m_SirOld.Bd.Count - 1
                         ' The previous inflow flag is taken from the earlier saved line with the
                         ' same data number and detail sequence.
@@ -296,13 +298,13 @@ Partial Public Class FRM_D31_001
                         End Select
                     End If
 
-                    ' The block counts only when its Fld(4) code and all four dimensions match.
-                    ' The warehouse is not compared. A block whose Fld(0) flag is True must also
+                    ' The block counts only when its Fld(4) code, its warehouse and all four
+                    ' dimensions match. A block whose Fld(0) flag is True must also
                     ' have the previous flag All.
-                    If ((lngHIN_CD = False) AndAlso (typZaikoCalcInfo.HIN_CD = strKEY_RIREKI_NO) AndAlso
+                    If ((lngHIN_CD = False) AndAlso (typZaikoCalcInfo.HIN_CD = strKEY_RIREKI_NO) AndAlso (typZaikoCalcInfo.Soukoinfo.SOUKO_CD = strKEY_SOUKO_CD) AndAlso
                         (typZaikoCalcInfo.SUNPOU_1 = decKEY_SUNPOU_1) AndAlso (typZaikoCalcInfo.SUNPOU_2 = decKEY_SUNPOU_2) AndAlso
                         (typZaikoCalcInfo.SUNPOU_3 = decKEY_SUNPOU_3) AndAlso (typZaikoCalcInfo.SUNPOU_4 = decKEY_SUNPOU_4)) Or
-                       ((lngHIN_CD = True) AndAlso (typZaikoCalcInfo.HIN_CD = strKEY_RIREKI_NO) AndAlso (bytNyuukaFl = FKDef.genmNyuukaFl.All) AndAlso
+                       ((lngHIN_CD = True) AndAlso (typZaikoCalcInfo.HIN_CD = strKEY_RIREKI_NO) AndAlso (typZaikoCalcInfo.Soukoinfo.SOUKO_CD = strKEY_SOUKO_CD) AndAlso (bytNyuukaFl = FKDef.genmNyuukaFl.All) AndAlso
                         (typZaikoCalcInfo.SUNPOU_1 = decKEY_SUNPOU_1) AndAlso (typZaikoCalcInfo.SUNPOU_2 = decKEY_SUNPOU_2) AndAlso
                         (typZaikoCalcInfo.SUNPOU_3 = decKEY_SUNPOU_3) AndAlso (typZaikoCalcInfo.SUNPOU_4 = decKEY_SUNPOU_4)) Then
 
