@@ -415,6 +415,7 @@ Partial Public Class FRM_D31_001
                 ' A return of 15 shows no message box at this point.
                 If WW_Ret <> 15 Then
                     MessageBox.Show(WW_MsgText, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    WW_MsgText = ""
                 End If
             End If
 
