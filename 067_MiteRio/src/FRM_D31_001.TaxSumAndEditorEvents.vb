@@ -348,6 +348,7 @@ Partial Public Class FRM_D31_001
                                                       "再度、発注明細検索画面で検索し、選択し直してください。"
                                         End If
                                         MessageBox.Show(sErrMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                                        sErrMsg = ""
                                     End If
                                 Else
                                     m_MeisaiInput_HLineNo.Initialize()
