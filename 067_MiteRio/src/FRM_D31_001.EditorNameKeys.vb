@@ -78,10 +78,10 @@ Partial Public Class FRM_D31_001
                                         If txtTekiCd.Text <> FK02.gusrFK02_Tekiyou.TEKI_CD Then
                                             ChangeKosinBtnStateToCanUse()
                                         End If
-                                        EditorUpdateFromCell()
                                         With m_SpdInfo.Fld(5)
                                             SpdComm.SetCellValue_String(spd1_Main, intTopRow + .Dan, .Retu, FK02.gusrFK02_Tekiyou.TEKI_NM1 & FK02.gusrFK02_Tekiyou.TEKI_NM2, True)
                                         End With
+                                        EditorUpdateFromCell()
                                     End If
                                     ' Only a bare F4 commits the cell and moves on; with Ctrl, Alt
                                     ' or Shift the cell is left as it is.
@@ -327,7 +327,7 @@ Partial Public Class FRM_D31_001
                                 decTanka = Math.Abs(decTanka) * m_DenkuSir(intDenkuIdx).TANKA_FUGO
                                 ' The cell is written only when the price actually changes, so an
                                 ' unchanged lookup does not mark the row as edited.
-                                If txtEditorNum.Value.Value <> decTanka Then
+                                If Not txtEditorNum.Value.HasValue OrElse txtEditorNum.Value.Value <> decTanka Then
                                     With txtEditorNum
                                         .Value = decTanka
                                         .Modified = True
@@ -371,7 +371,7 @@ Partial Public Class FRM_D31_001
                             ' Fields 7, 10, 13 and 16 are passed as they stand in the record.
                             If FK18Sir.ShowSansyo(Me, m_Sirsk.CD.Trim(), strHinCd, strTankaKbn, decVal7, decVal10, decVal13, decVal16, decTanka, strTankaKbn) = 0 Then
                                 decTanka = Math.Abs(decTanka) * m_DenkuSir(intDenkuIdx).TANKA_FUGO
-                                If txtEditorNum.Value.Value <> decTanka Then
+                                If Not txtEditorNum.Value.HasValue OrElse txtEditorNum.Value.Value <> decTanka Then
                                     With txtEditorNum
                                         .Value = decTanka
                                         .Modified = True
