@@ -263,9 +263,10 @@ Exit_Function:
             chkAllSirsk.Checked = False
 
             ' This runs after DispSetting_By_DenpyoKinou in the constructor, so the check states
-            ' set here take precedence over the ones set there.
+            ' set here take precedence over the ones set there, except that the order target
+            ' stays off while order numbers are off.
             If gkinoURI_USE_JYUNO = True Then
-                chkTarget_Htu.Checked = True
+                chkTarget_Htu.Checked = gkinoSIR_USE_HTUNO
                 chkTarget_Sir.Checked = True
             End If
 
