@@ -413,12 +413,14 @@ Partial Public Class StockEntryForm
                 If m_PreVal.GenkaKjnYmd <> m_KjnDate.GenkaKjnYmd Then
                     '変更前の値を更新
                     m_PreVal.GenkaKjnYmd = m_KjnDate.GenkaKjnYmd
+                    IsUpd = True
                 End If
 
                 '変更前の値と異なる場合
                 If m_PreVal.ZaikoKjnYmd <> m_KjnDate.ZaikoKjnYmd Then
                     '変更前の値を更新
                     m_PreVal.ZaikoKjnYmd = m_KjnDate.ZaikoKjnYmd
+                    IsUpd = True
                 End If
             End With
 
