@@ -405,7 +405,7 @@ Partial Public Class StockEntryForm
     ''' <remarks>
     ''' </remarks>
     Private Sub SpdInput_On_Tanka(ByVal PI_FirstRow As Integer, Optional ByVal PI_RefreshTotal As Boolean = True)
-        ' Only the amount is rewritten; pricing basis, price and totals are left as they are.
+        ' Only the amount is rewritten, and totals when PI_RefreshTotal is set; pricing basis and price are left as they are.
         Dim strErrMsg As String = ""        '異常メッセージ
 
         Try
@@ -435,6 +435,9 @@ Partial Public Class StockEntryForm
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(21).Dan, .Fld(21).Retu, decKingk, False)
 
             End With
+
+            '計算結果を反映
+            If PI_RefreshTotal = True Then RefreshTotal(PI_FirstRow)
 
         Catch ex As Exception
             Dim st As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
