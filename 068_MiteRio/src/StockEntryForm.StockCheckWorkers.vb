@@ -568,10 +568,10 @@ LotChk_End:
         Finally
             If L_ErrMsg <> "" Then
                 ' Errors are added after any earlier ones, with a blank line between them.
-                If m_BgKick.ErrMsg <> "" Then
-                    m_BgKick.ErrMsg += vbCrLf & vbCrLf
+                If m_BgKousin.ErrMsg <> "" Then
+                    m_BgKousin.ErrMsg += vbCrLf & vbCrLf
                 End If
-                m_BgKick.ErrMsg += L_ErrMsg
+                m_BgKousin.ErrMsg += L_ErrMsg
             End If
             ' Nothing here sets this flag to True, so SubAfterKousinBtn runs on every path, even
             ' after an exception.
@@ -649,6 +649,7 @@ CheckHyojiPG_Proc_End:
 
             '実行されている間 待機する
             p.WaitForExit()
+            p.Dispose()
 
             m_BgKick.IsKickOk = False
             m_BgKick.IsEntryOk = False
