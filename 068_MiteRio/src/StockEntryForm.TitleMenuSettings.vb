@@ -285,6 +285,9 @@ Partial Public Class StockEntryForm
             Dim st As New StackTrace()
             Dim sf As StackFrame = st.GetFrame(0)
 
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf _
+            & sf.GetMethod().ReflectedType.ToString & vbCrLf _
+            & sf.GetMethod().Name    'メソッド名
         Finally
             Try
                 ' The dataset is disposed on every exit path, including the early Return 15 and
