@@ -476,6 +476,7 @@ Partial Public Class StockEntryForm
                     MessageBox.Show(strEM, C_GAMEN_NAME, _
                                               MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 End If
+                strEM = ""
             End If
             Me.txtDenNo.Modified = False
             Me.lblDenNo_Title.Text = "伝票No"
