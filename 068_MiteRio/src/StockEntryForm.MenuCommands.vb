@@ -49,10 +49,10 @@ Partial Public Class StockEntryForm
 
             Dim dmylp As New DefaultSheetDataModel
 
-            ' Copies two sheet rows from the line above into the new line, and the -1 columns
+            ' Copies the DanSuu sheet rows of the line above into the new line, and the -1 columns
             ' take whole rows. This must come after SpdAddNewRow, or it would overwrite the
             ' current line.
-            CType(ItemSpread.ActiveSheet.Models.Data, DefaultSheetDataModel).Copy(p_AddNewRow - m_SpdInfo.DanSuu, -1, p_AddNewRow, -1, 2, -1)
+            CType(ItemSpread.ActiveSheet.Models.Data, DefaultSheetDataModel).Copy(p_AddNewRow - m_SpdInfo.DanSuu, -1, p_AddNewRow, -1, m_SpdInfo.DanSuu, -1)
 
             ' The copy brings every cell along, so these fields are cleared again in the new
             ' line. Each one is addressed by its Dan row offset inside the line and its Retu
