@@ -383,7 +383,7 @@ Partial Public Class StockEntryForm
                 If m_GamenKyoka.RowMov Then
                     ' Copy is gated by RowMov, not by a permission of its own. It is refused when
                     ' field 31 of the previous record holds "713".
-                    If 0 < PI_Row And strNyuSoukoCd <> "713" Then
+                    If 0 < intChgRowReca And strNyuSoukoCd <> "713" Then
                         mnuRowCopy.Enabled = True
                     Else
                         mnuRowCopy.Enabled = False
