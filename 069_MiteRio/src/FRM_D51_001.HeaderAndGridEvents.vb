@@ -593,9 +593,11 @@ Partial Public Class FRM_D51_001
                 Exit Sub
             End If
 
-            Dim frmImp2 = New FRM_D51_002
+            Using frmImp2 As New FRM_D51_002
 
-            frmImp2.ShowDialog()
+                frmImp2.ShowDialog()
+
+            End Using
 
         Catch ex As Exception
 
