@@ -432,7 +432,7 @@ Partial Public Class FRM_D51_001
 
                         Select Case CType(intI, FRM_D51_001.fldId)
                             Case fldId.DUMMY
-                                .CellStyleNm = Text             'シートの初期表示時のセル書式
+                                .CellStyleNm = C_STYLENAME_TEXT   'シートの初期表示時のセル書式
                                 .ValueAsNewRow = ""             '新規入力時のセルの初期表示値
 
                             Case Else
