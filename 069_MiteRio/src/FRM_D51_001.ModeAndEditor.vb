@@ -553,7 +553,7 @@ Partial Public Class FRM_D51_001
                 Case "Ctl_GcColorNum"
                     With CType(m_curEditor, Ctl_GcColorNum)
                         P_blnDataModified = .Modified
-                        P_decGenkaTanka = .Value.Value
+                        P_decGenkaTanka = .Value.GetValueOrDefault()
                     End With
                 Case "Ctl_GcColorDate"
                     With CType(m_curEditor, Ctl_GcColorDate)
