@@ -437,9 +437,8 @@ Partial Public Class FRM_D51_001
             w_Hijyu = PI_Hijyu
             wLotInputInfo.Initialize()
 
-            ' Only the Jis rounding method computes anything here. Under any other method no
-            ' branch runs and the result is 0, even for the shapes that would otherwise keep the
-            ' incoming value.
+            ' Only the Jis rounding method computes anything here. Under any other method the
+            ' incoming value is kept for every shape.
             If FK01.gunyMARUME_KEI_HOU = genmMarumeKeiHou.Jis Then
                 Select Case PI_JurKeiFl
                     Case genmJurKeiFl.Kan
@@ -491,6 +490,8 @@ Partial Public Class FRM_D51_001
                         wTaniJur = PO_TaniJur
                     Case Else '未設定  処理なし
                 End Select
+            Else
+                wTaniJur = PO_TaniJur
             End If
 
             '単位あたり重量の上限下限オーバーは以下IF文で拾う
