@@ -303,7 +303,7 @@ PROC_EXIT:
                 Call FK01.FK01_CalcKessanYmd(txtDenYmd.Text, .SETL_YMD)
                 Call FK01.FK01_CalcMonSimYmd(txtDenYmd.Text, .MON_SIMYMD)
                 .DEN_YMD = txtDenYmd.Text
-                .DEN_NO = CInt(txtDenNo.Text)
+                .DEN_NO = If(txtDenNo.Text = "", 0, CInt(txtDenNo.Text))
                 ' This code must match the one written on each body line in MakeBdList, and it
                 ' must exist in m_DenkuNskAll for the name lookup below.
                 .DENKU_CD = "713"
