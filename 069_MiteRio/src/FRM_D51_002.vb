@@ -296,6 +296,10 @@ Public Class FRM_D51_002
             Dim objStack As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
             strMsg = ex.Message & vbCrLf & vbCrLf & objStack.GetMethod().ReflectedType.ToString & vbCrLf & objStack.GetMethod().Name
         Finally
+            If m_frmSyori IsNot Nothing Then
+                m_frmSyori.Close()
+                m_frmSyori = Nothing
+            End If
             If strMsg <> "" Then MessageBox.Show(strMsg, "棚卸入力", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Try
 
@@ -767,7 +771,7 @@ ExitTry:
                             PO_ErrMsg = "値[ " + strItem + " ]を数値に変換できません"
                             GoTo ExitTry
                         End If
-                        If CInt(strItem) < 0 Or CInt(strItem) > 999999.99 Then
+                        If decChk < 0D Or decChk > 999999.99D Then
                             PO_ErrMsg = strItem + "が範囲外です(指定可能範囲　0～" + CStr(999999.99) + ")     値 = " + strItem
                             GoTo ExitTry
                         End If
@@ -784,8 +788,8 @@ ExitTry:
                             PO_ErrMsg = "値[ " + strItem + " ]を数値に変換できません"
                             GoTo ExitTry
                         End If
-                        If CInt(strItem) < 0 Or CInt(strItem) > 9999999D Then
-                            PO_ErrMsg = strItem + "が範囲外です(指定可能範囲　0～" + CStr(9999999D) + ")     値 = " + strItem
+                        If decChk < 0D Or decChk > 9999999.9999D Then
+                            PO_ErrMsg = strItem + "が範囲外です(指定可能範囲　0～" + CStr(9999999.9999D) + ")     値 = " + strItem
                             GoTo ExitTry
                         End If
 
@@ -798,8 +802,8 @@ ExitTry:
                                 PO_ErrMsg = "値[ " + strItem + " ]を数値に変換できません"
                                 GoTo ExitTry
                             End If
-                            If CInt(strItem) < 0 Or CInt(strItem) > 9999999D Then
-                                PO_ErrMsg = strItem + "が範囲外です(指定可能範囲　0～" + CStr(9999999D) + ")     値 = " + strItem
+                            If decChk < 0D Or decChk > 9999999.9999D Then
+                                PO_ErrMsg = strItem + "が範囲外です(指定可能範囲　0～" + CStr(9999999.9999D) + ")     値 = " + strItem
                                 GoTo ExitTry
                             End If
                         End If
