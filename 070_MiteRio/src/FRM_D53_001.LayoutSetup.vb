@@ -196,8 +196,8 @@ Partial Public Class FRM_D53_001
 			PO_ErrMsg = ""
 
 			' Must run before the height pass, which reads the Visible values set here.
-			' Control.Visible reads False while a parent is hidden, so the result depends on what
-			' is actually shown.
+			' Each child's own Visible setting is read, so a hidden parent or an unshown form does
+			' not change the result.
 			For Each pnl In pnlHd.Controls
 				' Matches the exact type name, so a Panel subclass is neither hidden here nor
 				' counted in the height.
@@ -207,7 +207,7 @@ Partial Public Class FRM_D53_001
 					'なかった場合 Visible=False
 					visibled_Exist = False
 					For Each pnl_Ctl In pnl.Controls
-						If pnl_Ctl.Visible = True Then
+						If IsOwnVisible(pnl_Ctl) = True Then
 							visibled_Exist = True
 							Exit For
 						End If
@@ -242,6 +242,13 @@ Partial Public Class FRM_D53_001
 			PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod.ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
 
 		End Try
+	End Function
+
+	Private Function IsOwnVisible(ByVal ctl As Control) As Boolean
+		Dim fld As System.Reflection.FieldInfo = GetType(Control).GetField("STATE_VISIBLE", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static)
+		Dim mth As System.Reflection.MethodInfo = GetType(Control).GetMethod("GetState", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Integer)}, Nothing)
+		If fld Is Nothing OrElse mth Is Nothing Then Return ctl.Visible
+		Return CBool(mth.Invoke(ctl, New Object() {fld.GetValue(Nothing)}))
 	End Function
 
 	Private Function SpdInitialize( _
