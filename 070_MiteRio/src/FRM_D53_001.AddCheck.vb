@@ -182,9 +182,9 @@ Partial Public Class FRM_D53_001
                     End Select
                 End If
 
-                ' When txtGenbaCd is blank, g_GenbaRec is not reloaded above, so this check
-                ' reads whatever that record already holds.
-                If MDL_Main.g_GenbaRec.SIYO_KBN <> FKDef.genmSiyoKbn.SiyoOn Then
+                ' g_GenbaRec is reloaded above only when txtGenbaCd is entered, so this check
+                ' runs only in that case.
+                If txtGenbaCd.Text.Trim <> "" AndAlso MDL_Main.g_GenbaRec.SIYO_KBN <> FKDef.genmSiyoKbn.SiyoOn Then
                     PO_ErrMsg = "指定されたデータは、現場の使用区分が「使用する」に設定されていないため、新規伝票を作成できません。" & vbCrLf & _
                                 "現場登録で使用区分の設定を変更して下さい。"
                     Exit Try
