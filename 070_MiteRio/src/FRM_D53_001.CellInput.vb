@@ -250,6 +250,8 @@ Partial Public Class FRM_D53_001
                 '
                 If wRetu_Str <= Com06.Com06_99toDD(g_Toksk.SEIQ_KAKUTEI_YMD) Then                                   ' リース止日＜締日 → 赤フラグON
                     Call SpdComm.SetCellValue_Boolean(spd1_Main, PI_FirstRow + .Fld(9).Dan, .Fld(9).Retu, True)                               ' リース止赤フラグ
+                Else
+                    Call SpdComm.SetCellValue_Boolean(spd1_Main, PI_FirstRow + .Fld(9).Dan, .Fld(9).Retu, False)                              ' リース止赤フラグ
                 End If
 
             End With
