@@ -257,7 +257,7 @@ Partial Public Class FRM_D53_001
                             .NISSU = 0
 
                             'KEIZOKU_FL≠0(継続計上)
-                            If .KEIZOKU_FL <> 0 Then
+                            If .KEIZOKU_FL <> 0 AndAlso sPreSime_YMD <> "" Then
                                 ' The Substring calls below read this as yyyyMMdd: (6, 2) is the
                                 ' day and (4, 4) is the month and day. A shorter value throws, and
                                 ' the Catch turns that into -255.
