@@ -98,7 +98,7 @@ Partial Public Class FRM_D53_001
 
             'リース止日
             If Trim(Me.txtLeaseEndYmd.Text) = "" Then
-                PO_FocusCtl = Me.txtKensyuYmd
+                PO_FocusCtl = Me.txtLeaseEndYmd
                 PO_ErrMsg = "リース止日を入力して下さい。"
                 GoTo EXIT_FUNC
             End If
