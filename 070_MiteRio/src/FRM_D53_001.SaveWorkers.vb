@@ -273,6 +273,7 @@ Partial Public Class FRM_D53_001
                                                                           m_BgKousin.ErrMsg,
                                                                           m_BgKousin.SaiWrnMsg)
                         If iRtn <> 0 Then
+                            m_BgKousin.Result = bgKousinResult.Err
                             Exit Try
                         End If
                     End If
@@ -344,6 +345,7 @@ Partial Public Class FRM_D53_001
                             ' Only a negative return aborts; otherwise the loop runs over whatever
                             ' SeibiUriLst holds.
                             If iRtn < 0 Then
+                                m_BgKousin.Result = bgKousinResult.Err
                                 Exit Try
                             End If
 
@@ -362,6 +364,7 @@ Partial Public Class FRM_D53_001
                                                                                       m_BgKousin.ErrMsg)
                                     ' One failed delete abandons the whole transaction.
                                     If iRtn <> 0 Then
+                                        m_BgKousin.Result = bgKousinResult.Err
                                         Exit Try
                                     End If
                                 Next
@@ -437,7 +440,8 @@ Partial Public Class FRM_D53_001
             blnTrans = False
 
         Catch ex As Exception
-
+            m_BgKousin.Result = bgKousinResult.Err
+            m_BgKousin.ErrMsg = ex.Message
 
         Finally
             If blnTrans Then
@@ -730,6 +734,7 @@ Partial Public Class FRM_D53_001
             ' Blocks this worker thread until the launched program ends; IsKickOk is True only for
             ' that span.
             myProcess.WaitForExit()
+            myProcess.Dispose()
             ' Both flags are cleared after a normal exit, which makes the clean-up block in
             ' FRM_D53_001_AfterBgwKick skip.
             m_BgKick_WithWait.IsKickOk = False
