@@ -356,6 +356,8 @@ Partial Public Class FRM_D53_001
                                                     jogai.HIN_NM1 = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(2).Dan, .Fld(2).Retu)
                                                     jogai.KIKAKU = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(3).Dan, .Fld(3).Retu)
                                                     jogai.SIRSK_CD = m_SpdHideFldLst(nSirSyoriKbn).SIRSK_CD
+                                                    jogai.JDATA_NO = m_SpdHideFldLst(nSirSyoriKbn).JDATA_NO
+                                                    jogai.JMEI_SEQ = m_SpdHideFldLst(nSirSyoriKbn).JMEI_SEQ
                                                     m_JokenHenkZan.listJogai.Add(jogai)
                                                 End If
                                             End If
