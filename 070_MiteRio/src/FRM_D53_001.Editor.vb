@@ -458,7 +458,7 @@ Partial Public Class FRM_D53_001
 
                     With CType(m_curEditor, Ctl_GcColorNum)
                         blnModified = .Modified
-                        decNum = .Value.Value
+                        decNum = .Value.GetValueOrDefault()
                     End With
 
 
