@@ -251,6 +251,7 @@ Public Class FRM_D53_003
                     ' Validated handler may already have run a search and set m_SerchCompFl. The
                     ' check below then skips a second search, and the flag is cleared so the next
                     ' F1 searches again.
+                    m_SerchCompFl = False
                     btnSearch.Focus()
 
                     If m_SerchCompFl = False Then
