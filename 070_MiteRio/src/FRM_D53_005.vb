@@ -49,6 +49,7 @@ Public Class FRM_D53_005
     Private m_curCol As Integer = -1                  ' 編集中の列Idx
     Private m_curEditor As Control = Nothing              ' 編集中のエディタ
     Private m_SpdMouseDownFlg As Boolean = False          ' スプレッド上でマウスが押されたか
+    Private m_InitFailed As Boolean = False               ' コンストラクタでの初期化失敗
 
 
     ''' <summary>
@@ -191,6 +192,7 @@ Public Class FRM_D53_005
                 ' DialogResult stays Abort, so a failed setup can be told apart from OK and
                 ' Cancel.
                 Me.DialogResult = Windows.Forms.DialogResult.Abort
+                m_InitFailed = True
             End If
         End Try
     End Sub
@@ -200,6 +202,11 @@ Public Class FRM_D53_005
         Dim strErrMsg As String = ""
         Dim ctlNextFocused As Control = Nothing
         Dim flgLoadOk As Boolean = False
+
+        If m_InitFailed Then
+            Me.DialogResult = Windows.Forms.DialogResult.Abort
+            Exit Sub
+        End If
 
         Try
 
