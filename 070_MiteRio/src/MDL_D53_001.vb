@@ -35,6 +35,7 @@ Public Module MDL_D53_001
                                ) As Integer
         Dim strErrMsg As String = ""
         Dim intRtn As Integer = -255
+        Dim frmSansyo As FRM_D53_003 = Nothing
         Try
             strErrMsg = ""
             ' Cleared first, so on 100 or -255 the caller always gets an empty structure and never
@@ -54,6 +55,7 @@ Public Module MDL_D53_001
                     Exit Try
                 End If
             End If
+            frmSansyo = m_SansyoForm
             m_SansyoForm.ShowDialog(PI_OwnerForm)
 
             ' Nothing in this method sets IsSelected to True. A selection reaches the caller only
@@ -74,10 +76,11 @@ Public Module MDL_D53_001
                         & sf.GetMethod().ReflectedType.ToString() & vbCrLf _
                         & sf.GetMethod().Name
         Finally
-            ' EndSansyo may already have closed the form and set it to Nothing. Dispose then
-            ' throws and the inner Try swallows it, so cleanup never hides the return code.
+            ' EndSansyo may already have closed the form and set it to Nothing, so the local
+            ' reference is disposed. The inner Try keeps cleanup from hiding the return code.
             Try
-                m_SansyoForm.Dispose()
+                If frmSansyo Is Nothing Then frmSansyo = m_SansyoForm
+                frmSansyo.Dispose()
                 m_SansyoForm = Nothing
             Catch ex As Exception
             End Try
