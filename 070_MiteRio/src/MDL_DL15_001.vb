@@ -1464,8 +1464,8 @@ Module MDL_DL15_001
                 End If
 
                 If CInt(drsNyuko(0).Item("SIME_TYPE")) = FKDef.genmSimeType.Tudo Then
-                    ' Only the base-fee lines of the first row's sales DATA_NO are loaded. The
-                    ' lookup by MEI_SEQ further down searches only that set.
+                    ' The base-fee lines of the first row's sales DATA_NO are loaded here. Each
+                    ' row reloads those of its own DATA_NO before the lookup by MEI_SEQ further down.
                     If GetData_Meisai_UriKihon(CInt(drsNyuko(0).Item("DATA_NO")), strErrMsg) < 0 Then
                         Exit Try
                     End If
@@ -1530,6 +1530,9 @@ Module MDL_DL15_001
                                 AddToTotalByZeirit(CStr(dr.Item("KAZEI_CD")), CStr(dr.Item("KAZEI_RM")), CInt(dr.Item("ZEIRIT")), CDec(dr.Item("KIN")), CDec(dr.Item("ZEIOFF")), CDec(dr.Item("ZEI")), CDec(dr.Item("IKKATUZEI")))
                             End If
 
+                            If GetData_Meisai_UriKihon(CInt(dr.Item("DATA_NO")), strErrMsg) < 0 Then
+                                Exit Try
+                            End If
                             drsKihon = m_dtKihon.Select("URI_MEI_SEQ = " & CInt(dr.Item("MEI_SEQ")), "")
                             If drsKihon.Length <> 0 Then
                                 ' A base-fee line prints on its own row only when its amount is
@@ -1686,32 +1689,17 @@ Module MDL_DL15_001
                     If m_Joken.injiKubunKisai = True Then
                         If m_TotalByZeirit.Count > 0 Then
 
-                            ' Before each total row the row counter is checked. A value of the
-                            ' form 30n+1 moves output to a new page; otherwise cy and the counter
-                            ' move down one row. This leaves blank rows between the last detail
-                            ' and the first total.
-                            If page Mod C_DSN_MEISAI_CNT = 1 Then
-                                '次のページに金額項目を表示
-                                intLine = intLine + 1
-                                MakeNewPage(page, intLine, cy, drsNyuko(0))
-                                cy = 0
-                            Else
+                            ' One blank row is left after the last detail unless the row counter
+                            ' is at a page boundary. Each total row then goes through MakeNewPage
+                            ' like a detail row.
+                            If page Mod C_DSN_MEISAI_CNT <> 1 Then
                                 '次の行に金額項目を表示
                                 cy = cy + 1
                                 page = page + 1
                             End If
 
                             For ii As Integer = 0 To m_TotalByZeirit.Count - 1
-                                If page Mod C_DSN_MEISAI_CNT = 1 Then
-                                    '次のページに金額項目を表示
-                                    intLine = intLine + 1
-                                    MakeNewPage(page, intLine, cy, drsNyuko(0))
-                                    cy = 0
-                                Else
-                                    '次の行に金額項目を表示
-                                    cy = cy + 1
-                                    page = page + 1
-                                End If
+                                MakeNewPage(page, intLine, cy, drsNyuko(0))
 
                                 .Cell("**金額", 0, cy).Attr.Format = "#,##0"
                                 .Cell("**消費税", 0, cy).Attr.Format = "#,##0"
@@ -1728,6 +1716,8 @@ Module MDL_DL15_001
                                 .Cell("**品名１+単品管理番号", 0, cy).Value = "売上金額 (" & strTaxNm & ")"
                                 .Cell("**金額", 0, cy).Value = m_TotalByZeirit(ii).KIN
                                 .Cell("**消費税", 0, cy).Value = m_TotalByZeirit(ii).ZEI
+                                cy = cy + 1
+                                page = page + 1
                             Next
                         End If
                     End If
@@ -1891,11 +1881,7 @@ Module MDL_DL15_001
                 Dim itemTanka As String = "HANBAI_" & PI_HanbaiNo & "_TANKA"
                 Dim itemBikou As String = "HANBAI_" & PI_HanbaiNo & "_BIKOU"
 
-                If CStr(PI_dr.Item("OUTHIN_CD")).Trim = "" Then
-                    .Cell("**商品コード", 0, PI_cy).Value = CStr(PI_dr.Item("HIN_CD"))
-                Else
-                    .Cell("**商品コード", 0, PI_cy).Value = CStr(PI_dr.Item("OUTHIN_CD"))
-                End If
+                .Cell("**商品コード", 0, PI_cy).Value = CStr(PI_dr.Item(itemHinCd))
 
                 .Cell("**品名１+単品管理番号", 0, PI_cy).Value = CStr(PI_dr.Item(itemHinNm1))
 
