@@ -198,7 +198,7 @@ Public Class CLS_D55_Seibi
 
                     ReaderZan = New DataSet
                     Com01Err = m_Com01.ExecuteAdapter(SqlStr, ReaderZan, "")
-                    If Com01Err <> Com01Def.Com01Err.Ok Then
+                    If Com01Err <> Com01Def.Com01Err.Ok AndAlso Com01Err <> Com01Def.Com01Err.Inv Then
                         If Com01Err = Com01Def.Com01Err.Inv Then
                             Return 15
                         Else
