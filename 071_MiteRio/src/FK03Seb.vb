@@ -621,6 +621,12 @@ Public Module FK03Seb
                 If m_JokenFK03Seb.SEIBI_YMD_to.Trim <> "" Then
                     ObjSB.AppendLine(" H.SEIBI_YMD <= '" & EscSql(m_JokenFK03Seb.SEIBI_YMD_to.Trim) & "' AND ")
                 End If
+                If m_JokenFK03Seb.DATA_NO_from.Trim <> "" Then
+                    ObjSB.AppendLine(" H.SEIBI_DATA_NO >= " & EscSqlNum(m_JokenFK03Seb.DATA_NO_from) & " AND ")
+                End If
+                If m_JokenFK03Seb.DATA_NO_to.Trim <> "" Then
+                    ObjSB.AppendLine(" H.SEIBI_DATA_NO <= " & EscSqlNum(m_JokenFK03Seb.DATA_NO_to) & " AND ")
+                End If
                 If m_JokenFK03Seb.DEN_NO_from.Trim <> "" Then
                     ObjSB.AppendLine(" H.SEIBI_NO >= " & EscSqlNum(m_JokenFK03Seb.DEN_NO_from) & " AND ")
                 End If
