@@ -164,6 +164,7 @@ Partial Public Class FRM_D55_001
 
             ' マスターの処理が終わるのを待つ
             prblProc.WaitForExit()
+            prblProc.Dispose()
 
             ' 後処理
             m_BgKick.IsKickOk = False
@@ -438,10 +439,12 @@ Partial Public Class FRM_D55_001
             End Select
 
             'プロセス起動
-            If System.Diagnostics.Process.Start(strFilePath, strProgArg) Is Nothing Then
+            Dim prcMst As Process = System.Diagnostics.Process.Start(strFilePath, strProgArg)
+            If prcMst Is Nothing Then
                 strEMsg = "『" & PI_MstPgName & "』の起動に失敗しました。"
                 Exit Sub
             End If
+            prcMst.Dispose()
 
             bProcess = True 'プロセス起動フラグ = True
             '返却待ち
