@@ -450,6 +450,8 @@ Partial Public Class FRM_D55_001
 									.Initialize()
 									.ZaikoYou = FKDef.genmFindZaikoYouhi.Need
 									.JigyouCd = m_sKnskInitJigyouCd
+									.SyokeihiCheckOn = 1
+									.SyokeihiLockOn = 3
 								End With
 								FK02.gusrFK02_HinCdTop = strBefore '### 前回の検索文字列
 								If FK02.FK02_Search_Hin(txtEditorStr_Cd.Text, True, FK02.gusrFK02_SearchCondHin, FK02.FK02Siyokbn.SiyoOn) = 0 Then
