@@ -222,7 +222,7 @@ Partial Public Class FRM_D55_001
                     Dim GcNum As Ctl_GcColorNum = m_curEditor
                     Value_Modified = GcNum.Modified
                     Value_Num_null = GcNum.Value
-                    Value_Num = Value_Num_null.Value
+                    Value_Num = Value_Num_null.GetValueOrDefault()
 
                 Case TypeOf m_curEditor Is Ctl_GcColorDate
 
