@@ -496,6 +496,12 @@ Partial Public Class CLS_D11_Uri
             SQL_Daicyo.AppendLine("  (D12.JDATA_NO = D08.JDATA_NO AND ")
             SQL_Daicyo.AppendLine("   D12.JMEI_SEQ = D08.JMEI_SEQ AND ")
             SQL_Daicyo.AppendLine("   D08.KAISYA_CD = '" & FK01.gstrKaiCd & "')")
+            SQL_Daicyo.AppendLine(" LEFT JOIN D53_KENSYU_HD AS D53 ON ")
+            SQL_Daicyo.AppendLine("   D53.KENSYU_DATA_NO = D11.KENSYU_DATA_NO AND ")
+            SQL_Daicyo.AppendLine("   D53.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
+            SQL_Daicyo.AppendLine(" LEFT JOIN D57_SEIBIURI_HD AS D57 ON ")
+            SQL_Daicyo.AppendLine("   D57.SEIBIURI_DATA_NO = D11.SEIBIURI_DATA_NO AND ")
+            SQL_Daicyo.AppendLine("   D57.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
             SQL_Daicyo.AppendLine("WHERE ")
             SQL_Daicyo.AppendLine(SQL_Joken_Daicyo)
