@@ -191,7 +191,7 @@ Partial Public Class CLS_D11_Uri
         ' KensyuHinCd and KensyuHinNm are copied untrimmed.
         PO_BdStruct.KensyuHinCd = CType(PI_dr("KensyuHinCd"), String)
         PO_BdStruct.KensyuHinNm = CType(PI_dr("KensyuHinNm"), String)
-        If CType(PI_dr("KEIZOKU_FL"), Integer) = 0 Then
+        If CType(PI_dr("Bd_KEIZOKU_FL"), Integer) = 0 Then
             PO_BdStruct.SYUKKA_FL = CType(PI_dr("SYUKKA_FL"), Integer)
             ' SyukkaCnt and SyukkaSur include this line, so one shipment and this line's SUR are
             ' taken off to leave what the other shipments hold. For example, SyukkaCnt 3,
