@@ -306,6 +306,7 @@ Partial Public Class CLS_D11_Uri
 
             ' SIME_YMD is passed to the lock only when KEIJO_FL is Sumi; otherwise an empty string
             ' is passed.
+            If PI_NeedTokskLock Then
             If PI_HdStruct.KEIJO_FL = FKDef.genmKeijoFl.Sumi Then
                 RtnCD =
                     Lock_M32_TOKSK(
@@ -324,6 +325,7 @@ Partial Public Class CLS_D11_Uri
                         PO_ErrMsg,
                         PI_HdStruct.M32_CNTER,
                         "")
+            End If
             End If
 
             ' -150 and -100 from the lock are returned unchanged so the caller can tell them
