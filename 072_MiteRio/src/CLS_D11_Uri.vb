@@ -68,7 +68,7 @@ Partial Public Class CLS_D11_Uri
             m_clsSyukka = New CLS_D08_Syukka(FK01.gcnnMain)
 
         Catch ex As Exception
-            '! 処理なし
+            strErrMsg = ex.Message
         Finally
             If strErrMsg <> "" Then
                 MessageBox.Show(strErrMsg, C_CLASS_NAME, MessageBoxButtons.OK, MessageBoxIcon.Warning)
