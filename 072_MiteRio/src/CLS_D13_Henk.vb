@@ -976,7 +976,7 @@ Public Class CLS_D13_Henk
                 '2：ロック失敗
 
                 PO_ErrMsg = "返却データの削除に失敗しました。" & vbCrLf _
-                & "(返却データ　返却データNo[" & PI_HenkDataNo & "])"
+                & "(返却データ　返却データNo[" & PI_HenkDataNo & "]"
 
                 PO_ErrMsg = PO_ErrMsg & ")"
 
@@ -1040,7 +1040,7 @@ Public Class CLS_D13_Henk
                 '2：ロック失敗
 
                 PO_ErrMsg = "返却データの削除に失敗しました。" & vbCrLf _
-                & "(返却データ　検収データNo[" & PI_KensyuDataNo & "])"
+                & "(返却データ　検収データNo[" & PI_KensyuDataNo & "]"
 
                 PO_ErrMsg = PO_ErrMsg & ")"
 
