@@ -1073,7 +1073,7 @@ exit_try:
             sbSqlstr.AppendLine(" ISNULL(D54.SUR, 0) AS D54_SUR, ")
             sbSqlstr.AppendLine(" ISNULL(M42.SIRSK_RM, '') AS M42_SIRSK_RM, ")
             ' 品名
-            sbSqlstr.AppendLine(" ISNULL(M52.HIN_NM, 0) AS Hin_HIN_NM, ")
+            sbSqlstr.AppendLine(" ISNULL(M52.HIN_NM, '') AS Hin_HIN_NM, ")
             sbSqlstr.AppendLine(" ISNULL(M52.TANI_JUR, 0) AS Hin_TANI_JUR, ")
             sbSqlstr.AppendLine(" ISNULL(M52.MESSON_TNK_NUKI, 0) AS Hin_MESSON_TNK_NUKI, ")
             sbSqlstr.AppendLine(" ISNULL(M52.MESSON_GEN_TNK_NUKI, 0) AS Hin_MESSON_GEN_TNK_NUKI, ")
@@ -1801,8 +1801,8 @@ exit_try:
             End Select
 
             '-----------------------------------------------------------------------
-            ' ■Ｄ51引取ヘッダーDELETE
-            lngKekka = Delete_D51_HIK_HD(PI_HdStruct.KAISYA_CD, PI_HdStruct.HIK_DATA_NO, PO_ErrMsg)
+            ' ■Ｄ51引取ヘッダーUPDATE
+            lngKekka = Update_D51_HIK_HD(PI_HdStruct, PI_MntYmd, PO_ErrMsg)
             If lngKekka <> 0 Then
                 'エラー
                 Exit Try
@@ -1811,17 +1811,9 @@ exit_try:
             '-----------------------------------------------------------------------
             ' ■Ｄ52引取明細DELETE（明細をすべて更新ではなく一旦消して追加）
             lngKekka = Delete_D52_HIK_BD(PI_HdStruct.KAISYA_CD, PI_HdStruct.HIK_DATA_NO, PO_ErrMsg)
-            ' Both header and lines are now gone, and the inserts below recreate them from
+            ' The lines are now gone, and the inserts below recreate them from
             ' PI_HdStruct. Any line not marked Add is therefore no longer stored after the
             ' update.
-            If lngKekka <> 0 Then
-                'エラー
-                Exit Try
-            End If
-
-            '-----------------------------------------------------------------------
-            ' ■Ｄ５１引取ヘッダーINSERT
-            lngKekka = Insert_D51_HIK_HD(PI_HdStruct, PI_MntYmd, PO_ErrMsg)
             If lngKekka <> 0 Then
                 'エラー
                 Exit Try
@@ -2300,10 +2292,12 @@ exit_try:
             sbSQL.AppendLine(" '" & EscapeSql(PI_HdStruct.MEMO) & "', ")
             sbSQL.AppendLine(" " & PI_HdStruct.KENSYU_SUMI_FL & ", ")
             sbSQL.AppendLine(" " & PI_HdStruct.DENHA_FL & ", ")
-            ' LINE_CNT equals Bd.Count.
+            ' LINE_CNT counts the lines marked Add.
             Dim iLineCnt As Integer = 0
             For idx As Integer = 0 To PI_HdStruct.Bd.Count - 1
-                iLineCnt = iLineCnt + 1
+                If PI_HdStruct.Bd(idx).KousinSiji = enmKouSiji.Add Then
+                    iLineCnt = iLineCnt + 1
+                End If
             Next
             sbSQL.AppendLine(" " & iLineCnt & ", ")
             sbSQL.AppendLine(" 'D57', ")
@@ -2397,7 +2391,9 @@ exit_try:
             sbSQL.AppendLine(" DENHA_FL = " & PI_HdStruct.DENHA_FL & ", ")
             Dim iLineCnt As Integer = 0
             For idx As Integer = 0 To PI_HdStruct.Bd.Count - 1
-                iLineCnt = iLineCnt + 1
+                If PI_HdStruct.Bd(idx).KousinSiji = enmKouSiji.Add Then
+                    iLineCnt = iLineCnt + 1
+                End If
             Next
             sbSQL.AppendLine(" LINE_CNT = " & iLineCnt & ", ")
             sbSQL.AppendLine(" MNT_PG_ID = 'D57', ")
