@@ -191,7 +191,7 @@ Partial Public Class CLS_D53_Kensyu
                 sbSQL.AppendLine(" ISNULL(M42.SIRSK_RM, '') AS Sirsk_SIRSK_RM, ")
                 sbSQL.AppendLine(" ISNULL(M42_ME.SIRSK_RM, '') AS Sirsk_Messon_SIRSK_RM, ")
                 sbSQL.AppendLine(" ISNULL(M42_ZN.SIRSK_RM, '') AS Sirsk_Zenson_SIRSK_RM, ")
-                sbSQL.AppendLine(" ISNULL(M52.HIN_NM, 0) AS Hin_HIN_NM, ")
+                sbSQL.AppendLine(" ISNULL(M52.HIN_NM, '') AS Hin_HIN_NM, ")
                 sbSQL.AppendLine(" ISNULL(M52.TANI_JUR, 0) AS Hin_TANI_JUR, ")
                 sbSQL.AppendLine(" ISNULL(M52.SIRSK_CD, '') AS Hin_SIRSK_CD, ")
                 sbSQL.AppendLine(" ISNULL(M52.MESSON_TNK_NUKI, 0) AS Hin_MESSON_TNK_NUKI, ")
