@@ -127,6 +127,7 @@ Partial Public Class CLS_D53_Kensyu
         ' only lines that have a header.
         sb.AppendLine(" LEFT JOIN D53_KENSYU_HD AS D53 ON ")
         sb.AppendLine("   D54_SEIBI.KENSYU_DATA_NO = D53.KENSYU_DATA_NO AND ")
+        sb.AppendLine("   D54_SEIBI.KAISYA_CD = D53.KAISYA_CD AND ")
         ' Every joined table is also limited to the same company code, so codes from other
         ' companies never match.
         sb.AppendLine("   D53.KAISYA_CD = '" & gstrKaiCd & "'")
