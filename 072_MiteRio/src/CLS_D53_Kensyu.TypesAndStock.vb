@@ -56,8 +56,8 @@ Partial Public Class CLS_D53_Kensyu
             nColPos = 0
         End Sub
 
-        Public Function Clone() As CLS_D53_Kensyu.gtypKensyuBd
-            Return CType(Me.MemberwiseClone, CLS_D53_Kensyu.gtypKensyuBd)
+        Public Function Clone() As CLS_D53_Kensyu.gtypKensyuBd_Seibi
+            Return CType(Me.MemberwiseClone, CLS_D53_Kensyu.gtypKensyuBd_Seibi)
         End Function
     End Structure
 
