@@ -683,10 +683,10 @@ Public Class CLS_D57_SeibiUri
                 sbSQL.AppendLine(" D53.TOKSK_CD = '" & SqlEsc(.TokskCd) & "' AND ")
             End If
             If .GenbaCd <> "" Then
-                sbSQL.AppendLine(" D53.GENBA_CD <= '" & SqlEsc(.GenbaCd) & "' AND ")
+                sbSQL.AppendLine(" D53.GENBA_CD = '" & SqlEsc(.GenbaCd) & "' AND ")
             End If
             If .SoukoCd <> "" Then
-                sbSQL.AppendLine(" D53.SOUKO_CD <= '" & SqlEsc(.SoukoCd) & "' AND ")
+                sbSQL.AppendLine(" D53.SOUKO_CD = '" & SqlEsc(.SoukoCd) & "' AND ")
             End If
             If .HenkYmd_Fr <> "" Then
                 sbSQL.AppendLine(" D53.HENK_YMD >= '" & SqlEsc(.HenkYmd_Fr) & "' AND ")
@@ -812,7 +812,7 @@ Public Class CLS_D57_SeibiUri
                 sbSQL.AppendLine(" ISNULL(M42_ZN.SIRSK_RM, '') AS Sirsk_Zenson_SIRSK_RM, ")
 
                 ' M52_品
-                sbSQL.AppendLine(" ISNULL(M52.HIN_NM, 0) AS Hin_HIN_NM, ")
+                sbSQL.AppendLine(" ISNULL(M52.HIN_NM, '') AS Hin_HIN_NM, ")
                 sbSQL.AppendLine(" ISNULL(M52.MESSON_TNK_NUKI, 0) AS Hin_MESSON_TNK_NUKI, ")
                 sbSQL.AppendLine(" ISNULL(M52.MESSON_GEN_TNK_NUKI, 0) AS Hin_MESSON_GEN_TNK_NUKI, ")
                 sbSQL.AppendLine(" ISNULL(M52.ZAIKO_TNK_NUKI, 0) AS Hin_ZAIKO_TNK_NUKI, ")
