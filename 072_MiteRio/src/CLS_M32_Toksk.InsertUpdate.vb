@@ -373,7 +373,10 @@ Partial Public Class CLS_M32_Toksk
             End If
 
             If PI_CanCommit = True Then
-                m_Com01.Commit()
+                If m_Com01.Commit() <> Com01Def.Com01Err.OK Then
+                    PO_ErrMsg = "トランザクションのコミットに失敗しました。"
+                    Exit Try
+                End If
                 ' Cleared so Finally does not roll back a committed transaction.
                 blnCom01 = False
             End If
