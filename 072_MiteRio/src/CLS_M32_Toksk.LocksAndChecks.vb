@@ -404,6 +404,7 @@ Partial Public Class CLS_M32_Toksk
             ' because they would be left without one.
             WorkSql = "SELECT TOKSK_CD, TOKSK_NM1 FROM M32_TOKSK "
             WorkSql = WorkSql & " WHERE SEQSK_CD = '" & Com06_ForSql(PI_DelCd, False) & "' AND TOKSK_CD <>  '" & Com06_ForSql(PI_DelCd, False) & "'"
+            WorkSql = WorkSql & " AND KAISYA_CD = '" & FK01.gstrKaiCd & "' "
             Ds = New DataSet
             ComRtn = m_Com01.ExecuteAdapter(WorkSql, Ds, "")
             Select Case ComRtn
