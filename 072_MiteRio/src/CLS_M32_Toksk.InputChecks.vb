@@ -160,12 +160,6 @@ Partial Public Class CLS_M32_Toksk
                 datOutList.Add(datOut)
             End If
 
-            If PI_Struct.SIME_TYPE = FKDef.genmSimeType.Tudo AndAlso PI_Struct.TAX_PROC_FL = FKDef.genmTaxProcFl.SeiqSoto Then
-                datOut = New MstDef.gtypMstErrCheck
-                datOut.SetValue("TAX_PROC_FL", "締切＝都度請求の場合、「請求時外税」は登録できません。「行毎外税」または「税計算なし」を指定してください")
-                datOutList.Add(datOut)
-            End If
-
             If PI_Struct.SIME_TYPE = FKDef.genmSimeType.Tuki AndAlso PI_Struct.GENKAKE_FL = FKDef.genmGenKakeFl.Cash Then
                 datOut = New MstDef.gtypMstErrCheck
                 datOut.SetValue("GENKAKE_FL", "締切＝月締の場合、現掛区分に「現金売上」は登録できません。「掛売上」を指定してください")
@@ -240,7 +234,7 @@ Partial Public Class CLS_M32_Toksk
 
                 Else
                     '都度請求時
-                    If PI_Struct.KAISYU_CD_TUDO = "" Then
+                    If PI_Struct.KAISYU_CD_TUDO.Trim = "" Then
                         datOut = New MstDef.gtypMstErrCheck
                         datOut.SetValue("KAISYU_CD_TUDO", "都度請求用の回収方法コードを設定してください")
                         datOutList.Add(datOut)
