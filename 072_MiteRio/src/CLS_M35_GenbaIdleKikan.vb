@@ -225,9 +225,7 @@ Public Class CLS_M35_GenbaIdleKikan
             End If
 
             If .GenbaCd <> "" Then
-                ' Unlike the other conditions, the site code is a contains match. FncSqlStr only
-                ' doubles quotes, so % or _ in the input still act as wildcards.
-                WW_Sql &= " M35.GENBA_CD LIKE '%" & FncSqlStr(.GenbaCd) & "%' AND "
+                WW_Sql &= " M35.GENBA_CD = '" & FncSqlStr(.GenbaCd) & "' AND "
             End If
 
             ' Dates are compared as strings with inclusive bounds, so both sides need the same
@@ -341,7 +339,7 @@ Public Class CLS_M35_GenbaIdleKikan
                 Exit Function
             End If
 
-            ' The site code is matched with LIKE, so several rows can come back. Only the first in
+            ' An empty site code leaves the site open, so several rows can come back. Only the first in
             ' TOKSK_CD, GENBA_CD, IDLE_KIKAN_FROM order is used.
             WW_DataRow = Ds.Tables(0).Rows(0)
 
