@@ -197,6 +197,9 @@ Public Class CLS_M71_SeibiTnk
         ' variable is refilled.
         PO_Struct.Initialize()
         With PI_DataRow
+            PO_Struct.SEIBI_BNR_CD = CStr(.Item("SEIBI_BNR_CD"))
+            PO_Struct.SEIBI_BNR_NM = CStr(.Item("SEIBI_BNR_NM"))
+            PO_Struct.LINE_NO = CInt(.Item("LINE_NO"))
             PO_Struct.SEIBI_NM = CStr(.Item("SEIBI_NM"))
             PO_Struct.TANKA = CDec(.Item("TANKA"))
             PO_Struct.GENTANKA = CDec(.Item("GENTANKA"))
@@ -379,6 +382,10 @@ Public Class CLS_M71_SeibiTnk
             ' An empty list returns 0 before locking or deleting, so an empty list never
             ' clears a category.
             If PI_StructList.Count = 0 Then
+                If PI_CanCommit = True Then
+                    m_Com01.Commit()
+                    blnCommit = False
+                End If
                 lngFncRtn = 0
                 Exit Try
             End If
