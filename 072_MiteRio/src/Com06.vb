@@ -1665,9 +1665,9 @@ Public Module Com06
         Dim strOut As String = Nothing
         If IsNumeric(objValue) Then
             If CStr(objValue) <> "" Or IsNothing(objValue) = True Then
-                ' The lookahead adds a comma after each run of digits that is followed by a
+                ' The lookahead adds a comma after each run of integer digits that is followed by a
                 ' multiple of three digits. Example: "1234567" becomes "1,234,567".
-                strOut = System.Text.RegularExpressions.Regex.Replace(CStr(objValue), "\d+?(?=(?:\d{3})+(?!\d))", "$&,")
+                strOut = System.Text.RegularExpressions.Regex.Replace(CStr(objValue), "(?<!\.\d*)\d+?(?=(?:\d{3})+(?!\d))", "$&,")
             End If
         Else
             ' Values IsNumeric rejects are shown as "0".
