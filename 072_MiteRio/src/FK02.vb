@@ -878,11 +878,12 @@ Module FK02
             If PI_ShowDisp = False Then
                 w_Sql = w_Sql & "SELECT TK.*, "
             End If
-            ' These columns repeat the same row's TOKSK_* names under SEQSK_* names.
-            w_Sql = w_Sql & " TK.TOKSK_KM AS SEQSK_KM, "
-            w_Sql = w_Sql & " TK.TOKSK_NM1 AS SEQSK_NM1, "
-            w_Sql = w_Sql & " TK.TOKSK_NM2 AS SEQSK_NM2, "
-            w_Sql = w_Sql & " TK.TOKSK_RM AS SEQSK_RM, "
+            ' These columns hold the names of the SQ row, the customer whose TOKSK_CD equals this
+            ' customer's SEQSK_CD.
+            w_Sql = w_Sql & " IsNull(SQ.TOKSK_KM, '') AS SEQSK_KM, "
+            w_Sql = w_Sql & " IsNull(SQ.TOKSK_NM1, '') AS SEQSK_NM1, "
+            w_Sql = w_Sql & " IsNull(SQ.TOKSK_NM2, '') AS SEQSK_NM2, "
+            w_Sql = w_Sql & " IsNull(SQ.TOKSK_RM, '') AS SEQSK_RM, "
             ' IsNull gives '' when no M42_SIRSK row matches SOUSAI_SIRSK_CD, so the CStr in
             ' SetTokskRec never meets DBNull for this column.
             w_Sql = w_Sql & " IsNull(SK.SIRSK_RM, '') AS SOUSAI_SIRSK_RM "
@@ -892,6 +893,8 @@ Module FK02
             ' The company condition sits in the ON clause rather than WHERE, so a customer with no
             ' matching supplier row is still returned. SOUSAI_SIRSK_RM is then '' through IsNull.
             w_Sql = w_Sql & " SK.SIRSK_CD = TK.SOUSAI_SIRSK_CD AND SK.KAISYA_CD = '" & gstrKaiCd & "' "
+            w_Sql = w_Sql & " LEFT JOIN M32_TOKSK AS SQ ON "
+            w_Sql = w_Sql & " SQ.TOKSK_CD = TK.SEQSK_CD AND SQ.KAISYA_CD = '" & gstrKaiCd & "' "
             ' Each optional condition below ends with AND, and the KAISYA_CD condition closes the
             ' clause. Any new condition must end with AND and go before it.
             w_Sql = w_Sql & "WHERE"
@@ -1297,6 +1300,9 @@ Module FK02
     Public Sub SetGenbaRec(ByRef PI_dtRow As DataRow, ByRef PO_GenbaRec As gtypGenba_Rec)
 
         PO_GenbaRec.Initialize()
+        If PI_dtRow.Table.Columns.Contains("TOKSK_CD") Then
+            PO_GenbaRec.TOKSK_CD = CStr(PI_dtRow("TOKSK_CD")).Trim
+        End If
         PO_GenbaRec.GENBA_CD = CStr(PI_dtRow("GENBA_CD")).Trim
         PO_GenbaRec.GENBA_NM1 = CStr(PI_dtRow("GENBA_NM1")).Trim
         PO_GenbaRec.GENBA_NM2 = CStr(PI_dtRow("GENBA_NM2")).Trim
@@ -3626,7 +3632,6 @@ Module FK02
                 w_RtnCode = 0
             End If
 
-            w_RtnCode = 0
             Exit Try
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
