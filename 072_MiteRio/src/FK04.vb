@@ -1118,7 +1118,7 @@ Module FK04
             '検索対象が指定されていない場合
             If PI_HinCd.Trim = "" Then
                 '一旦値をクリアして
-                m_dtTanpin.Rows.Clear()
+                If m_dtTanpin IsNot Nothing Then m_dtTanpin.Rows.Clear()
                 ' m_dtTanpin is shared by every caller of this sub. A table handed out earlier
                 ' through PO_dtTanpin is the same object, so clearing the rows here empties it
                 ' too.
@@ -1206,6 +1206,7 @@ Module FK04
         Catch ex As Exception
             Dim stTrace As StackTrace = New StackTrace(0)
             Dim stFrame As StackFrame = stTrace.GetFrame(0)
+            errMsg = ex.Message & vbCrLf & vbCrLf & stFrame.GetMethod().ReflectedType.ToString & vbCrLf & stFrame.GetMethod().Name
         Finally
             If errMsg <> "" Then
                 MessageBox.Show(errMsg, C_MODULE_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -1235,7 +1236,7 @@ Module FK04
             '検索対象が指定されていない場合
             If PI_SeibiBnrCd.Trim = "" Then
                 '一旦値をクリアして
-                m_dtSeibiTnk.Rows.Clear()
+                If m_dtSeibiTnk IsNot Nothing Then m_dtSeibiTnk.Rows.Clear()
                 ' m_dtSeibiTnk is shared by every caller. Any table handed out earlier through
                 ' PO_dtSeibiTnk is the same object and is emptied too.
                 PO_combo.DataSource = m_dtSeibiTnk
@@ -1342,6 +1343,7 @@ Module FK04
         Catch ex As Exception
             Dim stTrace As StackTrace = New StackTrace(0)
             Dim stFrame As StackFrame = stTrace.GetFrame(0)
+            errMsg = ex.Message & vbCrLf & vbCrLf & stFrame.GetMethod().ReflectedType.ToString & vbCrLf & stFrame.GetMethod().Name
         Finally
             If errMsg <> "" Then
                 MessageBox.Show(errMsg, C_MODULE_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
