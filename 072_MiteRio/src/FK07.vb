@@ -1209,7 +1209,7 @@ Module FK07
                     PO_Kazei(y).KAZEI_RM = CStr(.Item("KAZEI_RM")).Trim
                     PO_Kazei(y).ZEIRIT_KBN = .Item("ZEIRIT_KBN")
                     PO_Kazei(y).SIYO_KBN = .Item("SIYO_KBN")
-                    PO_Kazei(y).MinSEKOU = .Item("MinSEKOU")
+                    If Not IsDBNull(.Item("MinSEKOU")) Then PO_Kazei(y).MinSEKOU = .Item("MinSEKOU")
                     PO_Kazei(y).HUKBN = .Item("HUKBN")
 
                     If PO_CboBox IsNot Nothing Then
