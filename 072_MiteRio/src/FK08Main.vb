@@ -638,8 +638,12 @@ Partial Public Module FK08
                     Case genmHinSyuBnr.SystemUse
                         If PI_KihonFl Then
                             .Initialize(FK08TnkType.Uri_Kihon)
+                        Else
+                            .Initialize(FK08TnkType.Uri_Rental_Ikkatu)
                         End If
                     Case genmHinSyuBnr.Rent_Ikkatu
+                        .Initialize(FK08TnkType.Uri_Rental_Ikkatu)
+                    Case Else
                         .Initialize(FK08TnkType.Uri_Rental_Ikkatu)
                 End Select
                 .TokskCd = PI_UriTnkArg.TOKSK_CD.Trim
