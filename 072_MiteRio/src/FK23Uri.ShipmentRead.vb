@@ -108,7 +108,7 @@ Partial Public Module FK23Uri
         ' for this terminal and company. WF34 must be filled before this query runs. Shipments
         ' whose billing customer is missing from M32S drop out here as well.
         SQL.AppendLine(" INNER JOIN WF34_TOKSK AS WF34 ON ")
-        SQL.AppendLine("   WF34.SEQSK_CD = M32S.SEQSK_CD AND ")
+        SQL.AppendLine("   WF34.SEQSK_CD = M32S.TOKSK_CD AND ")
         SQL.AppendLine("   WF34.TANID = '" & FK01.gstrTanmatu & "' AND ")
         SQL.AppendLine("   WF34.KAISYA_CD = '" & FK01.gstrKaiCd & "'")
         SQL.AppendLine(" LEFT JOIN M62_HIN_SYU AS M62 ON ")
