@@ -168,7 +168,7 @@ Partial Public Module FK23Uri
         ' includes rows whose M32T or M32S lookup found nothing, so the earlier LEFT JOINs to
         ' those tables act as inner joins. If WF34 has no rows for gstrTanmatu, the query returns
         ' nothing.
-        sSQL.AppendLine("   WF34.SEQSK_CD = M32S.SEQSK_CD AND ")
+        sSQL.AppendLine("   WF34.SEQSK_CD = M32S.TOKSK_CD AND ")
         sSQL.AppendLine("   WF34.TANID = '" & SqlLiteral(gstrTanmatu) & "' AND ")
         sSQL.AppendLine("   WF34.KAISYA_CD = '" & SqlLiteral(gstrKaiCd) & "'")
 
