@@ -433,8 +433,8 @@ LblExitFunc:
             strSQL.AppendLine("WHERE ")
             strSQL.AppendLine(" KAISYA_CD = '" & gstrKaiCd & "' ")
 
-            Dim rsTrn As New DataSet
-            cnError = gcnnMain.ExecuteAdapter(strSQL.ToString, rsTrn, "")
+            rsTran = New DataSet
+            cnError = gcnnMain.ExecuteAdapter(strSQL.ToString, rsTran, "")
             'ロック中でないか、タイムアウトした場合は例外処理
             If cnError = Com01Def.Com01Err.LockErr Then
                 '他のユーザーが該当データを使用中の場合は以後の処理を中止する
