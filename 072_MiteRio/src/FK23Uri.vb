@@ -197,7 +197,7 @@ PROC_EXIT:
                                         , C_NOTICE_READ_HENKDATA_AKA _
                                         })
 
-            'WF34_TOKSKの全件削除
+            'WF34_TOKSKの自端末・自社分削除
             iRet = TruncateTable_WF34_TOKSK(PO_ErrMsg)
             If iRet <> Com01Def.C_OK Then
                 GoTo PROC_EXIT
@@ -346,7 +346,7 @@ PROC_EXIT:
 
 
     ''' <summary>
-    ''' 自動継続関連の一時作業ファイル（自動継続処理ワーク：WF34_TOKSK）のオールクリア
+    ''' 自動継続関連の一時作業ファイル（自動継続処理ワーク：WF34_TOKSK）の自端末・自社分クリア
     ''' </summary>
     ''' <param name="PO_ErrMsg">エラーメッセージ</param>
     ''' <returns>0:正常終了, 0以外:異常終了</returns>
@@ -363,11 +363,14 @@ PROC_EXIT:
             PO_ErrMsg = ""
 
             sbSqlStr.Length = 0
-            ' TRUNCATE removes the rows of every terminal and company, not only those of
-            ' gstrTanmatu and gstrKaiCd. The insert and update steps filter on both.
-            sbSqlStr.AppendLine("TRUNCATE TABLE WF34_TOKSK ")
+            ' Only the rows of gstrTanmatu and gstrKaiCd are removed, so other terminals'
+            ' runs keep their rows. The insert and update steps filter on both.
+            sbSqlStr.AppendLine("DELETE FROM WF34_TOKSK ")
+            sbSqlStr.AppendLine("WHERE ")
+            sbSqlStr.AppendLine(" KAISYA_CD = @KAISYA_CD AND ")
+            sbSqlStr.AppendLine(" TANID = @TANID")
 
-            Select Case gcnnMain.RunSql(sbSqlStr.ToString(), 0)
+            Select Case gcnnMain.RunSql(sbSqlStr.ToString(), 0, New System.Data.SqlClient.SqlParameter() {New System.Data.SqlClient.SqlParameter("@KAISYA_CD", gstrKaiCd), New System.Data.SqlClient.SqlParameter("@TANID", gstrTanmatu)})
                 Case Com01Def.Com01Err.LockErr
                     '他端末もしくは自端末で同処理中によるロックエラー
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、全件削除処理ができませんでした。" & vbCrLf & _
@@ -468,7 +471,7 @@ PROC_EXIT:
             sbSqlStr.AppendLine(" M32.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' ")
 
             ' PrKeyErr reports a key clash with rows already in the work table.
-            ' ReadSyukkaHenkData truncates the table before calling this.
+            ' ReadSyukkaHenkData clears this terminal's rows before calling this.
             Select Case gcnnMain.RunSql(sbSqlStr.ToString(), intRetCnt)
                 Case Com01Def.Com01Err.PrKeyErr
                     '主キーエラー
