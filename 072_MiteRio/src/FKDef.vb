@@ -1171,7 +1171,7 @@ Public Module FKDef
         KAZEI_CD = 3
         TANI_NM = 4
 
-        OFF_YMD = 8000
+        OFF_YMD = 8
         HAIT_KBN = 4
         KIKAN_FROM = 8
         KIKAN_TO = 8
