@@ -220,7 +220,7 @@ Partial Public Class FRM_D57_001
                     '-------------------------------------------------------------------------------------------
                     If L_HideFld.MEISAI_KBN = enmMeisaiKbn.Seibi Then
                         ' 同じデータは、データを元に戻す
-                        For L_I = PI_FirstRow + 1 To (spd1_Main.RowCount - 1) Step .DanSuu
+                        For L_I = PI_FirstRow + .DanSuu To (spd1_Main.RowCount - 1) Step .DanSuu
 
                             ' Rows after PI_FirstRow count as one group with it while their
                             ' KENSYU_MEI_SEQ matches. The scan stops at the first row that
@@ -296,7 +296,7 @@ Partial Public Class FRM_D57_001
                     If L_HideFld.MEISAI_KBN = enmMeisaiKbn.Seibi Then
                         ' Same group scan as in the checked branch: it stops at the first row with
                         ' a different KENSYU_MEI_SEQ.
-                        For L_I = PI_FirstRow + 1 To (spd1_Main.RowCount - 1) Step .DanSuu
+                        For L_I = PI_FirstRow + .DanSuu To (spd1_Main.RowCount - 1) Step .DanSuu
 
                             With m_SpdInfo.Fld(9)
                                 L_PtnTmp = GetCellValue_Integer(spd1_Main, L_I + .Dan, .Retu)
