@@ -386,7 +386,7 @@ PROC_EXIT:
                 If MessageBox.Show(strDateMsg & ControlChars.NewLine & "登録を続行しますか？",
                                    C_GAMEN_NAME, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) <> vbYes Then
                     '「いいえ」の場合、そのまま処理を終了する
-                    PO_FocusCtl = txtKensyuYmd
+                    PO_FocusCtl = txtUriYmd
                     GoTo PROC_EXIT
                 End If
 
