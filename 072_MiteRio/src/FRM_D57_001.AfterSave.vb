@@ -327,6 +327,7 @@ Partial Public Class FRM_D57_001
 
             '子画面終了待ち
             p.WaitForExit()
+            p.Dispose()
 
             m_BgKick_WithWait.IsKickOk = False
             m_BgKick_WithWait.IsEntryOk = False
@@ -672,8 +673,10 @@ Partial Public Class FRM_D57_001
                         Me.spd1.ActiveSheet.SetActiveCell(m_curRow, m_SpdInfo.Fld(0).Retu)
 
                         Dim cFrmDenpyoSettei As New FRM_D57_005
+                        Dim dlgResult As Windows.Forms.DialogResult = cFrmDenpyoSettei.ShowDialog()
+                        cFrmDenpyoSettei.Dispose()
                         ' Cancel leaves every setting and display unchanged.
-                        If cFrmDenpyoSettei.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Try
+                        If dlgResult <> Windows.Forms.DialogResult.OK Then Exit Try
 
                         ChangeFromSettei_Hyoji()
                         If Me.grpHd.Visible = True Then
