@@ -543,7 +543,7 @@ Partial Public Class FRM_D57_001
                     Select Case CType(ac, Control).Name
                         Case "txtSeibiUriNo"
                             kEnt = New System.Windows.Forms.KeyEventArgs(System.Windows.Forms.Keys.Return)
-                            txtKensyuNo_KeyDown(sender, kEnt)
+                            txtSeibiUriNo_KeyDown(sender, kEnt)
                     End Select
                     Me.ActiveControl = btnHyoji
                     btnHyoji_Click(Nothing, Nothing)
