@@ -611,6 +611,7 @@ Partial Public Class FRM_D57_001
             End Select
             Exit Sub
         Catch oExcept As Exception
+            sMsg = oExcept.Message
             Exit Sub
         Finally
             If sMsg <> "" Then
