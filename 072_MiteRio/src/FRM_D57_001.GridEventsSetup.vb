@@ -223,7 +223,7 @@ Partial Public Class FRM_D57_001
                                     ' The lookup result is written only when it differs from the
                                     ' current value, so an unchanged price does not flag the
                                     ' editor as modified.
-                                    If txtEditorNum.Value.Value <> ReturnVal Then
+                                    If Not txtEditorNum.Value.HasValue OrElse txtEditorNum.Value.Value <> ReturnVal Then
                                         With txtEditorNum
                                             .Value = ReturnVal
                                             .Modified = True
@@ -275,7 +275,7 @@ Partial Public Class FRM_D57_001
                                 If FK18Uri.ShowSansyo(objSel, _frmObj, ReturnVal) = 0 Then
 
                                     '   検索した「単価」を画面にセット
-                                    If txtEditorNum.Value.Value <> ReturnVal Then
+                                    If Not txtEditorNum.Value.HasValue OrElse txtEditorNum.Value.Value <> ReturnVal Then
                                         With txtEditorNum
                                             .Value = ReturnVal
                                             .Modified = True
