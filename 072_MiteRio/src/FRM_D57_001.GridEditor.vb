@@ -203,7 +203,7 @@ Partial Public Class FRM_D57_001
                     dTemp = GetCellValue_Decimal(Me.spd1_Main, m_curRow, m_curCol)
                     Select Case iFldIdx
                         Case 4, 5, 6
-                            If dTemp = -1 Then  '返品の場合数値表示はマイナスである
+                            If dTemp < 0 Then  '返品の場合数値表示はマイナスである
                                 eSign = GrapeCity.Win.Editors.ValueSignControl.Negative
                             Else
                                 eSign = GrapeCity.Win.Editors.ValueSignControl.None
@@ -434,6 +434,7 @@ Partial Public Class FRM_D57_001
                 Case 8
                     ' The code from the latest m_MeisaiInput_Sirsk lookup goes into the hidden
                     ' record, which is written back below.
+                    If typ_WakHideFld.SIRSK_CD <> m_MeisaiInput_Sirsk.SIRSK_CD Then bFld_KigainZan = True
                     typ_WakHideFld.SIRSK_CD = m_MeisaiInput_Sirsk.SIRSK_CD
 
                     If bFld_KigainZan = True Then
