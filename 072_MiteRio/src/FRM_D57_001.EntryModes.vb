@@ -696,6 +696,10 @@ Partial Public Class FRM_D57_001
 
                 Me.txtSoukoCd.Text = .D53_SOUKO_CD      '倉庫コード
                 Me.lblSoukoRm.Text = .M50_SOUKO_RM
+
+                Me.txtUriYmd.Text = .URI_YMD                    '売上日
+                Me.txtUriYmd.Modified = False
+
                 Me.txtHenkYmd.Text = .D53_HENK_YMD
                 Me.txtHenkYmd.Modified = False
 
