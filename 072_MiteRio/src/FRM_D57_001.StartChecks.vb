@@ -258,6 +258,7 @@ Partial Public Class FRM_D57_001
             End If
 
             '現場マスタ取得
+            g_GenbaRec.Initialize()
             If m_KensyuOld.GENBA_CD <> "" Then
                 ' Searched with SiyoAll for the same reason as the customer: an inactive site is
                 ' found and gets the usage message.
@@ -274,7 +275,7 @@ Partial Public Class FRM_D57_001
                 End If
             End If
             '使用区分チェック
-            If g_GenbaRec.SIYO_KBN <> FKDef.genmSiyoKbn.SiyoOn Then
+            If m_KensyuOld.GENBA_CD <> "" AndAlso g_GenbaRec.SIYO_KBN <> FKDef.genmSiyoKbn.SiyoOn Then
                 PO_ErrMsg = "指定されたデータは、現場の使用区分が「使用する」に設定されていないため、新規伝票を作成できません。" & vbCrLf & _
                             "現場登録で使用区分の設定を変更して下さい。"
                 Exit Function
