@@ -620,7 +620,7 @@ Partial Public Class FRM_FK02_001
         '商品参照以外詳細部は必要ないため非表示とする
         If Not (m_iniFK02Mode = FK02.FK02Mode.Hin) And Not (m_iniFK02Mode = FK02.FK02Mode.Hin_Multi) Then
             grpHinSyosai.Visible = False
-            Splitter1.Visible = True     '多分だめ
+            Splitter1.Visible = False     '多分だめ
         End If
 
     End Sub
