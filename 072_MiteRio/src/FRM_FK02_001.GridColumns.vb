@@ -753,6 +753,7 @@ Partial Public Class FRM_FK02_001
                 ' In Hin_Multi mode OK never closes the dialog or sets the selection flag. Each
                 ' press adds the active row to spdSub and returns, so several products can be
                 ' collected; F5 (btnKettei) is the key that finishes a multi pick.
+                If Me.m_ds.Tables.Count = 0 OrElse Me.m_ds.Tables(0).Rows.Count = 0 OrElse Me.spdMain.ActiveSheet.ActiveRowIndex < 0 Then Exit Sub
                 dr1 = Me.m_ds.Tables(0).Rows(Me.spdMain.ActiveSheet.ActiveRowIndex)
 
                 ' TANPIN_FL marks a composite product. Its component items are looked up with
