@@ -241,7 +241,7 @@ Partial Public Class FRM_FK02_001
                 End If
                 If WrkList.Count = 1 Then
                     strWhere &= (" AND (" & WrkList(0) & ")")
-                Else
+                ElseIf WrkList.Count > 1 Then
                     strWhere &= (" AND (")
                     For wI As Integer = 0 To WrkList.Count - 1
                         If wI = WrkList.Count - 1 Then
