@@ -1157,6 +1157,7 @@ ExitProc:
     ''' A double-click confirms through the same path as OK, using the active row.
     ''' </summary>
     Private Sub spdMain_CellDoubleClick(sender As Object, e As FarPoint.Win.Spread.CellClickEventArgs) Handles spdMain.CellDoubleClick
+        If e.ColumnHeader Then Exit Sub
         btnOk_Click(Nothing, Nothing)
     End Sub
 
