@@ -167,7 +167,7 @@ Partial Public Class FRM_FK03_KEN
                         SelectRowsAllOrNone(True)
                     Else
                         ' 選択行が設定されていない場合に先頭行を選択
-                        If Not m_RefreshOnly_On_Knsk OrElse m_nSelectRowIdx < 0 Then
+                        If Not m_RefreshOnly_On_Knsk OrElse m_nSelectRowIdx < 0 OrElse m_nSelectRowIdx >= .RowCount Then
                             m_nSelectRowIdx = 0
                         End If
                         .SetActiveCell(m_nSelectRowIdx, 0)
