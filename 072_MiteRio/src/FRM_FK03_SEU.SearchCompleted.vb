@@ -106,6 +106,7 @@ Partial Public Class FRM_FK03_SEU
                         Else
                             'ひとつしか選択できない場合の処理
                             If m_RefreshOnly_On_Knsk = False OrElse m_nSelectRowIdx < 0 Then m_nSelectRowIdx = 0
+                            If m_nSelectRowIdx > .RowCount - 1 Then m_nSelectRowIdx = .RowCount - 1
 
                             ' ShowActiveCell scrolls to whichever cell is active, so the kept row
                             ' must be made active before scrolling.
