@@ -274,7 +274,7 @@ FuncExit:
             lblTkaKakeRate_Per.Visible = False
         End If
 
-        If m_SelTnk.CanSelect = True Then
+        If m_SelTnk.CanSelect = True AndAlso (txtTkaKakeRate.Value.HasValue OrElse Not (FK08.m_FK08Info.IsUseTkaKakeRate = True AndAlso bCanSelect <> False)) Then
             If FK08.m_FK08Info.IsUseTkaKakeRate = True AndAlso bCanSelect <> False Then
                 ' The rate is a percentage applied before rounding. For example, a price of 1234.5
                 ' at a rate of 90 gives 1111.05, which is then rounded to gKetaTANKA_SYOSU_DISP
@@ -304,7 +304,7 @@ FuncExit:
         Dim dSaiyouTnk As Decimal = 0
         ' While the rate field is hidden, the label keeps the unscaled price set in LeaveCell.
         If txtTkaKakeRate.Visible Then
-            If m_SelTnk.CanSelect = True Then
+            If m_SelTnk.CanSelect = True AndAlso txtTkaKakeRate.Value.HasValue Then
                 dSaiyouTnk = m_SelTnk.Kin * txtTkaKakeRate.Value.Value / 100
                 dSaiyouTnk = CType(Com07.COM07_RoundDecimal(ToDouble(dSaiyouTnk), FK01.gKetaTANKA_SYOSU_DISP, FK08.m_FK08Info.KNG_HSU_FL, False), Decimal)
                 lblSaiyouTnk.Text = Format(dSaiyouTnk, m_sTnkFormat)
@@ -393,7 +393,7 @@ FuncExit:
     ''' <remarks></remarks>
     Private Function SpdDataSetting(ByRef PO_ErrMsg As String) As Integer
 
-        Dim Ret As Integer
+        Dim Ret As Integer = -255
 
         Try
             PO_ErrMsg = ""
@@ -442,6 +442,7 @@ FuncExit:
             ' visibility and the OK button already match that cell when the dialog opens.
             spd1_LeaveCell(spd1, e)
 
+            Ret = 0
         Catch ex As Exception
             Dim st As System.Diagnostics.StackTrace
             Dim sf As System.Diagnostics.StackFrame
