@@ -332,17 +332,18 @@ Public Class FRM_FK18_URI
             chkTarget_KariMit.Checked = False
 
             '表示対象
+            '売上単価履歴は売上のみを検索する(見積・受注は使用不可のまま)
             If FK18Uri.m_SansyoInfo.ChkTarget = FK18Uri.genmchkTarget.JyuOnly Then                         '受注
                 chkTarget_Mit.Checked = False
-                chkTarget_Jyu.Checked = True
-                chkTarget_Uri.Checked = False
+                chkTarget_Jyu.Checked = False
+                chkTarget_Uri.Checked = True
             ElseIf FK18Uri.m_SansyoInfo.ChkTarget = FK18Uri.genmchkTarget.UriOnly Then                    '売上
                 chkTarget_Mit.Checked = False
                 chkTarget_Jyu.Checked = False
                 chkTarget_Uri.Checked = True
             Else
-                chkTarget_Mit.Checked = True
-                chkTarget_Jyu.Checked = True
+                chkTarget_Mit.Checked = False
+                chkTarget_Jyu.Checked = False
                 chkTarget_Uri.Checked = True
             End If
 
