@@ -336,8 +336,11 @@ Partial Public Class CLS_D06_Jyu
 
             Next
             If PI_CanCommit Then
-                Call m_Com01.Commit()
-                ' The flag is cleared right after Commit so the Finally block does not roll back
+                If m_Com01.Commit() <> Com01Def.Com01Err.Ok Then
+                    PO_ErrMsg = "トランザクションのコミットに失敗しました。"
+                    Exit Try
+                End If
+                ' The flag is cleared right after a successful Commit so the Finally block does not roll back
                 ' work that is already committed.
                 blnTransFlg = False
             End If
