@@ -70,8 +70,8 @@ Partial Public Class CLS_D06_Jyu
             If PI_HdStruct.MDATA_NO <> 0 Then
                 ret = Lock_D01_MIT_HD(PI_HdStruct.KAISYA_CD, PI_HdStruct.MDATA_NO, PO_ErrMsg, PI_HdStruct.CNTER_Mit)
                 Select Case ret
-                    ' Unlike the other results, -150 does not stop here. It falls through to the
-                    ' quotation update below, the same as 0.
+                    ' Unlike the other results, -150 does not stop here. It skips the
+                    ' quotation update below and carries on.
                     Case -150 '未ロック、もしくは他の端末で削除された
 
                     Case -100 '楽観ロックエラー
@@ -86,10 +86,12 @@ Partial Public Class CLS_D06_Jyu
                         GoTo ERR_RTN
                 End Select
 
+                If ret = 0 Then
                 ret = Update_D01_MIT_HD( _
                          PI_HdStruct.KAISYA_CD, PI_HdStruct.MDATA_NO, genmJyuRelayFl.Ari, PI_MntYmd, PO_ErrMsg)
                 If ret <> 0 Then
                     GoTo ERR_RTN '失敗ならエラー
+                End If
                 End If
             End If
 
