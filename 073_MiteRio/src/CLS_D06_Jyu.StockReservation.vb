@@ -370,8 +370,8 @@ Partial Public Class CLS_D06_Jyu 'clsJyutyu.vb
             strSQL.AppendLine(" YUKO_FL=" & PI_YukoZaikoStruct.YUKO_FL & ", ")
             strSQL.AppendLine(" SETUDAN_FL=" & PI_YukoZaikoStruct.SETUDAN_FL & ", ")
             strSQL.AppendLine(" JYU_HIKIATE_FL=" & PI_YukoZaikoStruct.JYU_HIKIATE_FL & ", ")
-            ' TRK_YMD and MNT_YMD both receive PI_MntYmd.
-            strSQL.AppendLine(" TRK_YMD='" & Replace(PI_MntYmd, "'", "''") & "', ")
+            ' TRK_YMD keeps its stored value, and MNT_YMD receives PI_MntYmd.
+            strSQL.AppendLine(" TRK_YMD=TRK_YMD, ")
             strSQL.AppendLine(" MNT_YMD='" & Replace(PI_MntYmd, "'", "''") & "', ")
             strSQL.AppendLine(" INPMAN='" & Replace(PI_YukoZaikoStruct.INPMAN, "'", "''") & "', ")
             ' In VB "+" binds tighter than "&", so the counter is incremented as a number before
@@ -579,7 +579,7 @@ Partial Public Class CLS_D06_Jyu 'clsJyutyu.vb
             strSQL.AppendLine("　R32.MEI_SEQ = JB.JMEI_SEQ AND ")
             ' Only rows at the latest CDATA_NO for this order number are reset. Older CDATA_NO
             ' generations keep their flags.
-            strSQL.AppendLine("　R32.CDATA_NO = (SELECT MAX(CDATA_NO) FROM R32_YUKO_SOUKO_HIN WHERE DEN_BNR_CD ='4' AND DATA_NO = " & PI_Jdata_No & ") AND ")
+            strSQL.AppendLine("　R32.CDATA_NO = (SELECT MAX(CDATA_NO) FROM R32_YUKO_SOUKO_HIN WHERE DEN_BNR_CD ='4' AND DATA_NO = " & PI_Jdata_No & " AND KAISYA_CD ='" & Replace(gstrKaiCd, "'", "''") & "') AND ")
             strSQL.AppendLine("　R32.KAISYA_CD ='" & Replace(gstrKaiCd, "'", "''") & "' ")
 
             '----- UPDATE文実行(Transaction開始) -----
