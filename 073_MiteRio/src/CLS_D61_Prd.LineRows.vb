@@ -284,8 +284,10 @@ Partial Public Class CLS_D61_Prd
             stbSQL.AppendLine(" HIN_SYU_CD = '" & Replace(PI_BdStruct.HIN_SYU_CD, "'", "''") & "', ")
             stbSQL.AppendLine(" HDATA_NO = " & PI_BdStruct.HDATA_NO & ", ")
             stbSQL.AppendLine(" HTU_NO = '" & Replace(PI_BdStruct.HTU_NO, "'", "''") & "', ")
-            ' TRK_YMD, MNT_YMD, CHG_YMD and INPMAN are not in this list, so they keep the values
-            ' written on insert.
+            ' MNT_YMD and CHG_YMD take the operation date. TRK_YMD and INPMAN are not in this
+            ' list, so they keep the values written on insert.
+            stbSQL.AppendLine(" MNT_YMD = '" & Replace(PI_MntYmd, "'", "''") & "', ")
+            stbSQL.AppendLine(" CHG_YMD = '" & Replace(PI_MntYmd, "'", "''") & "', ")
             stbSQL.AppendLine(" CNTER = (CNTER + 1) ")
 
             stbSQL.AppendLine("WHERE ")
