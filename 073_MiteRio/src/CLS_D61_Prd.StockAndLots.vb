@@ -338,7 +338,9 @@ Partial Public Class CLS_D61_Prd
                     For iCnt As Integer = 0 To ds.Tables("D62").Rows.Count - 1
                         ' Values are trimmed and joined with no separator. For example, body lots
                         ' with ORG_LOT_RENBAN "12" and "15" give "1215".
-                        strOrgLot_No = strOrgLot_No & CStr(ds.Tables("D62").Rows(iCnt)("ORG_LOT_RENBAN")).Trim
+                        If Not IsDBNull(ds.Tables("D62").Rows(iCnt)("ORG_LOT_RENBAN")) Then
+                            strOrgLot_No = strOrgLot_No & CStr(ds.Tables("D62").Rows(iCnt)("ORG_LOT_RENBAN")).Trim
+                        End If
                     Next
                 Case Else
                     PO_ErrMsg = "データの読み込みに失敗しました(LOT管理テーブル更新用明細ﾃﾞｰﾀ)"
@@ -581,7 +583,7 @@ Partial Public Class CLS_D61_Prd
             strSQL.AppendLine("H.JUR, ")
             strSQL.AppendLine(" '" & Replace(PI_MntYmd, "'", "''") & "' AS TRK_YMD, ")
             strSQL.AppendLine(" '" & Replace(PI_MntYmd, "'", "''") & "' AS MNT_YMD, ")
-            strSQL.AppendLine(" '" & Replace(PI_KaisyaCd, "'", "''") & "' AS INPMAN ")
+            strSQL.AppendLine("H.INPMAN ")
             strSQL.AppendLine("FROM D61_PRD_HD AS H  ")
             strSQL.AppendLine("LEFT JOIN M52_HIN AS M52 ON  ")
             strSQL.AppendLine("M52.HIN_CD = H.KANSEIHIN_CD AND  ")
