@@ -199,7 +199,7 @@ Partial Public Class CLS_M52_Hin
             strSql += " LEFT JOIN M53_SOUKO_HIN AS SOHN ON "
             strSql += "  SOHN.HIN_CD = HN.HIN_CD AND "
             strSql += "  SOHN.KAISYA_CD = HN.KAISYA_CD "
-            strSql += " INNER JOIN M50_SOUKO AS SO2 ON "
+            strSql += " LEFT JOIN M50_SOUKO AS SO2 ON "
             strSql += "  SO2.SOUKO_CD = SOHN.SOUKO_CD AND "
             strSql += "  SO2.KAISYA_CD = SOHN.KAISYA_CD "
         End If
@@ -210,29 +210,29 @@ Partial Public Class CLS_M52_Hin
 
             '品番CD
             If .Cd1 <> "" Then
-                strSql += " HN.HIN_CD >= '" & .Cd1 & "' AND "
+                strSql += " HN.HIN_CD >= '" & .Cd1.Replace("'", "''") & "' AND "
             End If
             If .Cd2 <> "" Then
-                strSql += " HN.HIN_CD <= '" & .Cd2 & "' AND "
+                strSql += " HN.HIN_CD <= '" & .Cd2.Replace("'", "''") & "' AND "
             End If
             If .Cd_Not <> "" Then
-                strSql += " HN.HIN_CD <> '" & .Cd_Not & "' AND "
+                strSql += " HN.HIN_CD <> '" & .Cd_Not.Replace("'", "''") & "' AND "
             End If
             If .Cd_Like <> "" Then
-                strSql += " HN.HIN_CD LIKE '%" & .Cd_Like & "%' AND "
+                strSql += " HN.HIN_CD LIKE '%" & .Cd_Like.Replace("'", "''") & "%' AND "
             End If
             '品名(カナ)
             If .Km_Like <> "" Then
-                strSql += "HN.HIN_KM LIKE N'%" & .Km_Like & "%' AND "
+                strSql += "HN.HIN_KM LIKE N'%" & .Km_Like.Replace("'", "''") & "%' AND "
             End If
             '品名(漢字)
             If .Nm_Like <> "" Then
-                strSql += " (HN.HIN_NM LIKE N'%" & .Nm_Like & "%' OR HN.HIN_NM2 LIKE N'%" & .Nm_Like & "%') AND "
+                strSql += " (HN.HIN_NM LIKE N'%" & .Nm_Like.Replace("'", "''") & "%' OR HN.HIN_NM2 LIKE N'%" & .Nm_Like.Replace("'", "''") & "%') AND "
             End If
 
             '略称
             If .Rm_Like <> "" Then
-                strSql += " HN.HIN_RM LIKE N'%" & .Rm_Like & "%' AND "
+                strSql += " HN.HIN_RM LIKE N'%" & .Rm_Like.Replace("'", "''") & "%' AND "
             End If
 
             '事業所CD
@@ -424,7 +424,7 @@ Partial Public Class CLS_M52_Hin
             '倉庫関連(必要に応じて有効)
             If PI_NeedSouko Then
                 If .TrkSouko <> "" Then
-                    strSql += " SOHN.SOUKO_CD = " & .TrkSouko & " AND "
+                    strSql += " SOHN.SOUKO_CD = '" & .TrkSouko & "' AND "
                 End If
             End If
 
@@ -464,7 +464,7 @@ Partial Public Class CLS_M52_Hin
                 End If
             Else '降順
                 If .SortKey = enmSortKey.KouSunpou Then
-                    strSql += "ORDER BY HN.KOUSYU_CD DESC,HN.KEIJOU_CD ASC, HN.SUNPOU_1, HN.SUNPOU_2, HN.SUNPOU_3, HN.SUNPOU_4 DESC "
+                    strSql += "ORDER BY HN.KOUSYU_CD DESC,HN.KEIJOU_CD DESC, HN.SUNPOU_1 DESC, HN.SUNPOU_2 DESC, HN.SUNPOU_3 DESC, HN.SUNPOU_4 DESC "
                 Else
                     strSql += "ORDER BY HN.HIN_CD DESC "
                 End If
