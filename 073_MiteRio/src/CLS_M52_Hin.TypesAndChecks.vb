@@ -596,6 +596,7 @@ Partial Public Class CLS_M52_Hin
             CHG_TNK_YMD = ""
             SUR_HGEN_TNK_NUKI = 0
             JUR_HGEN_TNK_NUKI = 0
+            JUR_HGEN_TNK_ = 0
             SUR_HSIR_TNK_NUKI = 0
             JUR_HSIR_TNK_NUKI = 0
             SUR_HURI_TNK_NUKI = 0
