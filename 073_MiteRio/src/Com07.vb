@@ -137,9 +137,8 @@ Public Module Com07
                     '切捨て
                     WW_Num = Left(WW_Value, WW_IntCnt + PI_Place + 1)
                 Case Com07_RoundKbn.Up
-                    ' Only the digit right after the kept places is tested for Up. Later digits do
-                    ' not force a round-up.
-                    If WW_1stDecimal = "0" Then
+                    ' For Up, any nonzero digit after the kept places forces a round-up.
+                    If Mid(WW_Value, WW_IntCnt + PI_Place + 2).Trim("0"c) = "" Then
                         '切捨て
                         WW_Num = Left(WW_Value, WW_IntCnt + PI_Place + 1)
                     Else
@@ -253,9 +252,9 @@ Public Module Com07
                 ' digits gives 12346.
                 WW_DecimalPosition = PI_Keta - WW_IntCnt
                 If WW_DecimalPosition < 0 Then
-                    WW_Num = COM07_MarumeEx(PI_Num, 0)
+                    WW_Num = COM07_MarumeEx(WW_Num, 0)
                 ElseIf WW_DecimalPosition = 0 Then
-                    WW_Num = COM07_MarumeEx(PI_Num, 0)
+                    WW_Num = COM07_MarumeEx(WW_Num, 0)
                 ElseIf WW_Int = "0" Then
                     If WW_DecimalCnt > 0 Then
                         WW_DecimalPosition = 0
@@ -268,13 +267,13 @@ Public Module Com07
                         ' Places = position of the first nonzero decimal + PI_Keta - 1. Example:
                         ' 0.004567 with 2 significant digits gives 4 places.
                         WW_DecimalPosition = WW_DecimalPosition + PI_Keta - 1
-                        WW_Num = COM07_MarumeEx(PI_Num, WW_DecimalPosition)
+                        WW_Num = COM07_MarumeEx(WW_Num, WW_DecimalPosition)
                     Else
                         WW_Num = WW_Num
                     End If
                 Else
                     WW_DecimalPosition = PI_Keta - WW_IntCnt
-                    WW_Num = COM07_MarumeEx(PI_Num, WW_DecimalPosition)
+                    WW_Num = COM07_MarumeEx(WW_Num, WW_DecimalPosition)
                 End If
                 '有効桁数丸めではない時
             Else
@@ -287,7 +286,7 @@ Public Module Com07
                     Select Case kan
                         ' Ties go to even by the last kept digit: 2.5 gives 2, 3.5 gives 4.
                         Case "5"
-                            If WW_DecimalCnt >= PI_Keta + 1 Then
+                            If Mid(WW_Decimal, PI_Keta + 2).Trim("0"c) = "" Then
                                 If PI_Keta = 0 Then
                                     Select Case Right(WW_Int, 1)
                                         Case "0", "2", "4", "6", "8"
