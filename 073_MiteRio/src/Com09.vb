@@ -101,7 +101,7 @@ Public Module Com09
             ' A form wider than the area is pinned to its left edge.
             If WL_X < WL_Rect.Left OrElse WL_Rect.Width < PI_Form.Width Then
                 WL_X = WL_Rect.Left
-            ElseIf WL_Rect.Width < WL_X + PI_Form.Width Then
+            ElseIf WL_Rect.Right < WL_X + PI_Form.Width Then
                 ' With the area at Left 0 and Width 1920, a form 800 wide at X 1500 overruns, so X
                 ' becomes 1120.
                 WL_X = WL_Rect.Left + (WL_Rect.Width - PI_Form.Width)
@@ -113,7 +113,7 @@ Public Module Com09
             ' to its top.
             If WL_Y < WL_Rect.Top OrElse WL_Rect.Height < PI_Form.Height Then
                 WL_Y = WL_Rect.Top
-            ElseIf WL_Rect.Height < WL_Y + PI_Form.Height Then
+            ElseIf WL_Rect.Bottom < WL_Y + PI_Form.Height Then
                 WL_Y = WL_Rect.Top + (WL_Rect.Height - PI_Form.Height)
             End If
 
