@@ -42,6 +42,7 @@ Public Module Com12
 
         Try
             '画面キャプチャを取得
+            If memoryImage IsNot Nothing Then memoryImage.Dispose()
             memoryImage = CaptureControl(frm)
 
             ' The file name is fixed, so each capture replaces the last one.
@@ -59,7 +60,7 @@ Public Module Com12
             End If
 
             'ファイルに新規シートを追加
-            Dim pckg = New ExcelPackage(excelFile)
+            Using pckg As New ExcelPackage(excelFile)
             With pckg.Workbook.Worksheets.Add("Sheet1")
                 'シートに画面キャプチャの画像を貼り付ける
                 CType(.Drawings.AddPicture("img", memoryImage), ExcelDrawing).SetPosition(1, 1)
@@ -73,9 +74,10 @@ Public Module Com12
                 .PrinterSettings.LeftMargin = 0.4D
                 .PrinterSettings.RightMargin = 0.4D
                 .PrinterSettings.HeaderMargin = 1D
-                .PrinterSettings.BottomMargin = 1D
+                .PrinterSettings.FooterMargin = 1D
             End With
             pckg.Save()
+            End Using
 
             'Excelファイル起動
             Process.Start(fileName)
