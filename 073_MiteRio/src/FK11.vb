@@ -83,9 +83,11 @@ Module FK11
             ' the filter.
             PO_ZaikoM.SOUKO_CD = CStr(r1("SOUKO_CD")).Trim()
             PO_ZaikoM.HIN_CD = CStr(r1("HIN_CD")).Trim()
-            ' Because of the LEFT JOIN, an M53 row with no M52 row gives SUNPOU_4 as DBNull. CDec
-            ' then throws, and the Catch turns this into -255 with the exception text.
-            PO_ZaikoM.STD_SUNPOU = CDec(r1("SUNPOU_4"))
+            ' Because of the LEFT JOIN, an M53 row with no M52 row gives SUNPOU_4 as DBNull. The
+            ' standard size then keeps its initialized value of 0 and the limits are still read.
+            If Not IsDBNull(r1("SUNPOU_4")) Then
+                PO_ZaikoM.STD_SUNPOU = CDec(r1("SUNPOU_4"))
+            End If
             PO_ZaikoM.SAITEI_ZAI_SUR = CDec(r1("SAITEI_ZAI_SUR"))
             PO_ZaikoM.TEKISEI_ZAI_SUR = CDec(r1("TEKISEI_ZAI_SUR"))
             PO_ZaikoM.SAIDAI_ZAI_SUR = CDec(r1("SAIDAI_ZAI_SUR"))
