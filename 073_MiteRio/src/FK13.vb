@@ -758,7 +758,7 @@ Public Module FK13
                 End If
             End If
 
-            If .JogaiDATA_NO <> 0 Then
+            If .JogaiHtuDATA_NO <> 0 Then
                 sqlstr.AppendLine(" D22.HDATA_NO <> " & .JogaiHtuDATA_NO & " AND ")
             End If
 
@@ -858,11 +858,11 @@ Public Module FK13
                 End If
             End If
 
-            If .JogaiDATA_NO <> 0 Then
+            If .JogaiHtuDATA_NO <> 0 Then
                 sqlstr.AppendLine(" D22.HDATA_NO <> " & .JogaiHtuDATA_NO & " AND ")
             End If
 
-            If .JogaiDATA_NO <> 0 Then
+            If .JogaiSirDATA_NO <> 0 Then
                 sqlstr.AppendLine(" D31.DATA_NO <> " & .JogaiSirDATA_NO & " AND ")
             End If
 
