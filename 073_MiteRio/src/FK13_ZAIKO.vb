@@ -779,9 +779,10 @@ GetErr:
             If PI_Joken.JOGAI_URI_DATA_NO <> 0 Then
                 SQL.AppendLine(" D08.URI_DATA_NO <>" & PI_Joken.JOGAI_URI_DATA_NO & " AND   ")
             End If
-            ' D08 is not filtered by company in this subquery. Only the join on JB.KAISYA_CD,
-            ' together with the WHERE on JB columns, limits the rows to gstrKaiCd.
-            SQL.AppendLine(" D08.INOUT_YMD > '" & PI_Joken.KIJUN_YMD & "' ")
+            ' D08 is filtered by company in this subquery, and the join on JB.KAISYA_CD,
+            ' together with the WHERE on JB columns, also limits the rows to gstrKaiCd.
+            SQL.AppendLine(" D08.INOUT_YMD > '" & PI_Joken.KIJUN_YMD & "' AND ")
+            SQL.AppendLine(" D08.KAISYA_CD ='" & gstrKaiCd & "'  ")
             SQL.AppendLine(" GROUP BY  ")
             SQL.AppendLine(" D08.JDATA_NO ,D08.JMEI_SEQ ")
             SQL.AppendLine(" ) AS JS ")
@@ -929,7 +930,8 @@ GetErr:
                 If PI_Joken.JOGAI_SIR_DATA_NO <> 0 Then
                     SQL.AppendLine(" D23.SIR_DATA_NO <>" & PI_Joken.JOGAI_SIR_DATA_NO & " AND   ")
                 End If
-                SQL.AppendLine(" D23.INOUT_YMD > '" & PI_Joken.KIJUN_YMD & "' ")
+                SQL.AppendLine(" D23.INOUT_YMD > '" & PI_Joken.KIJUN_YMD & "' AND ")
+                SQL.AppendLine(" D23.KAISYA_CD ='" & gstrKaiCd & "'  ")
                 SQL.AppendLine(" GROUP BY  ")
                 SQL.AppendLine(" D23.HDATA_NO ,D23.HMEI_SEQ ")
                 SQL.AppendLine(" ) AS HS ")
