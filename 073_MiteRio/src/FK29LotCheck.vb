@@ -105,6 +105,10 @@ Friend Module FK29LotCheck
             PO_LotRelayInfo.Clear()
             sbWhere.Length = 0
             Dim w_Renban As String = ""
+            If PI_CheckLotRenban.CheckLotRenbanList.Count = 0 Then
+                iRet = 0
+                Exit Try
+            End If
             For ii As Integer = 0 To PI_CheckLotRenban.CheckLotRenbanList.Count - 1
                 If ii = 0 Then
                     w_Renban = PI_CheckLotRenban.CheckLotRenbanList.Item(ii)
