@@ -99,9 +99,9 @@ Partial Public Class FRM_D61_001
 
                     Dim wCnt As Integer
                     For wCnt = 0 To m_PrdOld.Bd.Count - 1
-                        ' Only the Z warehouse is matched. The second row below takes N_SOUKO_CD,
-                        ' so the result can hold keys for a warehouse other than PI_SoukoCd.
-                        If m_PrdOld.Bd(wCnt).Z_SOUKO_CD = PI_SoukoCd Then
+                        ' Either warehouse may match. Each row below is added only when its own
+                        ' warehouse is PI_SoukoCd.
+                        If m_PrdOld.Bd(wCnt).Z_SOUKO_CD = PI_SoukoCd OrElse m_PrdOld.Bd(wCnt).N_SOUKO_CD = PI_SoukoCd Then
                             If m_PrdOld.Bd(wCnt).HIN_CD = PI_HinCd Then
 
                                 ' Serial 0 marks a row with no lot, so it never enters the lot
@@ -136,7 +136,9 @@ Partial Public Class FRM_D61_001
                                     dr("New_INSU") = 0
                                     dr("New_JUR") = 0
 
-                                    dt.Rows.Add(dr)
+                                    If dtl.Z_SOUKO_CD = PI_SoukoCd Then
+                                        dt.Rows.Add(dr)
+                                    End If
 
                                     dr = dt.NewRow()
                                     dr("SOUKO_CD") = dtl.N_SOUKO_CD
@@ -160,7 +162,9 @@ Partial Public Class FRM_D61_001
                                     dr("Old_JUR") = dtl.N_JUR
                                     dr("New_INSU") = 0
                                     dr("New_JUR") = 0
-                                    dt.Rows.Add(dr)
+                                    If dtl.N_SOUKO_CD = PI_SoukoCd Then
+                                        dt.Rows.Add(dr)
+                                    End If
 
                                     dtl = Nothing
                                 End If
@@ -407,7 +411,7 @@ Partial Public Class FRM_D61_001
                                                 , drx("LOT_IN_YMD") _
                                                 , drx("LOT_SUR_GENTANKA") _
                                                 , drx("LOT_JUR_GENTANKA") _
-                                                , drx("LOT_NO") _
+                                                , drx("LOT_NO").ToString().Replace("'", "''") _
                                                 , drx("LOT_RENBAN") _
                                                 , drx("NEW_LOT_RENBAN") _
                                                 )
