@@ -97,12 +97,21 @@ Partial Public Class FRM_D61_001
                 With .Fld(64)
                     enmHsuFl = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu), FKDef.genmJurHsuFl)
                 End With
+                With .Fld(26)
+                    decKouJur = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
+                End With
+                With .Fld(14)
+                    decZaiJur = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
+                End With
+                With .Fld(38)
+                    decNyuJur = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
+                End With
 
                 Select Case PI_MeisaiKbn
                     Case enmSpdOneMeisaiKbn.KouLine
                         If enmKeiFl <> 0 Then
-                            ' decKouJur is set only here. When enmKeiFl is 0 it stays at its
-                            ' initial 0 when passed to AutoCalc_Kin.
+                            ' decKouJur is recalculated only here. When enmKeiFl is 0 it keeps
+                            ' the weight read from the grid when passed to AutoCalc_Kin.
                             AutoCalc_Jur(enmKeiFl, decKouTanJur, decKouSunpo, decKouSuryo, enmHsuFl, decKouJur)
                         End If
                         ' The amount is computed before the weight is written back, so it does not
