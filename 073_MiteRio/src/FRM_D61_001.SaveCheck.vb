@@ -472,16 +472,16 @@ Partial Public Class FRM_D61_001
                     If L_JyuryoSiyou AndAlso m_PrdNew.Bd(L_Row).K_JUR < 0 Then
                         L_NG = True
                     End If
-                    If L_IrisuSiyou AndAlso m_PrdNew.Bd(L_Row).K_INSU < 0 Then
+                    If L_ZIIrisuSiyou AndAlso m_PrdNew.Bd(L_Row).Z_INSU < 0 Then
                         L_NG = True
                     End If
-                    If L_JyuryoSiyou AndAlso m_PrdNew.Bd(L_Row).K_JUR < 0 Then
+                    If L_ZIJyuryoSiyou AndAlso m_PrdNew.Bd(L_Row).Z_JUR < 0 Then
                         L_NG = True
                     End If
-                    If L_IrisuSiyou AndAlso m_PrdNew.Bd(L_Row).K_INSU < 0 Then
+                    If L_NIIrisuSiyou AndAlso m_PrdNew.Bd(L_Row).N_INSU < 0 Then
                         L_NG = True
                     End If
-                    If L_JyuryoSiyou AndAlso m_PrdNew.Bd(L_Row).K_JUR < 0 Then
+                    If L_NIJyuryoSiyou AndAlso m_PrdNew.Bd(L_Row).N_JUR < 0 Then
                         L_NG = True
                     End If
 
@@ -496,13 +496,13 @@ Partial Public Class FRM_D61_001
                         L_NG = True
                     End If
                     L_KnSgn = "+"
-                    If L_TankaSiyou AndAlso m_PrdNew.Bd(L_Row).K_TANKA < 0 Then
+                    If L_KingakuSiyou AndAlso m_PrdNew.Bd(L_Row).K_KIN < 0 Then
                         L_NG = True
                     End If
-                    If L_ZITankaSiyou AndAlso m_PrdNew.Bd(L_Row).Z_TANKA < 0 Then
+                    If L_ZIKingakuSiyou AndAlso m_PrdNew.Bd(L_Row).Z_KIN < 0 Then
                         L_NG = True
                     End If
-                    If L_NITankaSiyou AndAlso m_PrdNew.Bd(L_Row).N_TANKA < 0 Then
+                    If L_NIKingakuSiyou AndAlso m_PrdNew.Bd(L_Row).N_KIN < 0 Then
                         L_NG = True
                     End If
 
