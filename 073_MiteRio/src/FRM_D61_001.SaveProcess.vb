@@ -100,7 +100,7 @@ Partial Public Class FRM_D61_001
                             PO_ErrMsg = "倉庫＝ " & PI_SoukoRm & " 、商品コード＝ " & PI_HinCd & vbCrLf & _
                                       "寸法１＝ " & PI_Sunpou1 & " 、寸法２＝ " & PI_Sunpou2 & " 、寸法３＝ " & PI_Sunpou3 & " 、長さ＝ " & PI_Sunpou4 & vbCrLf & _
                                       " の商品の実在庫重量が、最低在庫を割り込んでいます。" & vbCrLf & _
-                                      "（最新実在庫重量＝ " & strZaikoJuryo & " 、有効在庫重量＝ " & strZaikoJuryo & " ）"
+                                      "（最新実在庫重量＝ " & strZaikoJuryo & " 、有効在庫重量＝ " & strYukoZaikoJuryo & " ）"
                             Exit Try
                         Else
                             ' 入力単位坪は確認しない
@@ -109,7 +109,7 @@ Partial Public Class FRM_D61_001
                             PO_ErrMsg = "倉庫＝ " & PI_SoukoRm & " 、商品コード＝ " & PI_HinCd & vbCrLf & _
                                       "寸法１＝ " & PI_Sunpou1 & " 、寸法２＝ " & PI_Sunpou2 & " 、寸法３＝ " & PI_Sunpou3 & " 、長さ＝ " & PI_Sunpou4 & vbCrLf & _
                                       " の商品の実在庫重量が、0を割り込んでいます。" & vbCrLf & _
-                                      "（最新実在庫重量＝ " & strZaikoJuryo & " 、有効在庫重量＝ " & strZaikoJuryo & " ）"
+                                      "（最新実在庫重量＝ " & strZaikoJuryo & " 、有効在庫重量＝ " & strYukoZaikoJuryo & " ）"
                             Exit Try
                         End If
                     End If
@@ -218,12 +218,11 @@ Partial Public Class FRM_D61_001
                 tLotInfo.DATA_NO = m_Target.DATA_NO
                 tLotInfo.DEN_NO = Trim(txtDenNo.Text)
 
-                ' A lot number is queued only when the weight price and the count price both
-                ' changed, because the conditions are joined by AndAlso.
+                ' A lot number is queued when the weight price or the count price changed.
                 If m_PrdNew.Kanseihin_LOT_FL = FKDef.genmLotFl.LOT AndAlso _
                    m_PrdNew.KanseihinLotCnt <> 0 AndAlso _
-                   m_PrdNew.JUR_TANKA <> m_PrdOld.JUR_TANKA AndAlso _
-                   m_PrdNew.SUR_TANKA <> m_PrdOld.SUR_TANKA Then
+                   (m_PrdNew.JUR_TANKA <> m_PrdOld.JUR_TANKA OrElse _
+                   m_PrdNew.SUR_TANKA <> m_PrdOld.SUR_TANKA) Then
                     tLotInfo.CheckLotRenbanList.Add(m_PrdNew.LOT_RENBAN)
                 End If
                 If tLotInfo.CheckLotRenbanList.Count() <> 0 Then
