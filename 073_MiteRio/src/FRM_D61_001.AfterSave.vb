@@ -219,6 +219,7 @@ Partial Public Class FRM_D61_001
                 ' This blocks the worker thread, not the UI thread, until the order program
                 ' closes. Completion then drives the screen's after-save handling.
                 objProcess.WaitForExit()    '相手プロセスを待つ
+                objProcess.Dispose()
                 m_BgKick.IsKickOk = False
                 m_BgKick.IsEntryOk = False
             End With
@@ -480,6 +481,7 @@ Partial Public Class FRM_D61_001
 
         Catch ex As Exception
             Dim sf As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod().ReflectedType.ToString & vbCrLf & sf.GetMethod().Name
         Finally
             Try
                 If dtb IsNot Nothing Then
