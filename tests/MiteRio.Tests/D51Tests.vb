@@ -45,6 +45,7 @@ Public Class D51Tests
         FK01.gcnnMain.RunSql("DELETE FROM R31_SOUKO_HIN WHERE KAISYA_CD = '0001' AND SOUKO_CD = 'Z51'")
         FK01.gcnnMain.RunSql("DELETE FROM M52_HIN WHERE KAISYA_CD = '0001' AND HIN_CD IN ('TD51A', 'TD51B')")
         FK01.gcnnMain.RunSql("DELETE FROM M50_SOUKO WHERE KAISYA_CD = '0001' AND SOUKO_CD = 'Z51'")
+        FK01.gcnnMain.RunSql("DELETE FROM M12_KEIJOU WHERE KAISYA_CD = '0001' AND KEIJOU_CD = 'Z51'")
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -128,6 +129,42 @@ Public Class D51Tests
         Assert.Equal(-2D, CDec(bd.Rows(0)("INSU")))
         '倉庫商品累計にも伝票の行が入る
         Assert.Equal(1, Query("SELECT HIN_CD FROM R31_SOUKO_HIN WHERE KAISYA_CD = '0001' AND SOUKO_CD = 'Z51' AND DATA_NO = " & CInt(hdRows.Rows(0)("DATA_NO"))).Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub Unit_weight_of_the_item_is_kept_and_weighs_the_counted_difference()
+        '丸め計算方式は開始データのまま（0: 四捨五入、JIS ではない）。管の商品Ａは商品マスタの単位重量 2.5 を持つ
+        Seed("INSERT INTO M12_KEIJOU (KAISYA_CD, KEIJOU_CD, KEIJOU_NM, JUR_KEI_FL) VALUES ('0001', 'Z51', N'テスト管', 1)")
+        Seed("UPDATE M52_HIN SET KEIJOU_CD = 'Z51', TANI_JUR = 2.5 WHERE KAISYA_CD = '0001' AND HIN_CD = 'TD51A'")
+        Using f As New FRM_D51_001()
+            f.Show()
+            f.txtSoukoCd.Text = "Z51"
+            f.txtDenYmd.Text = "20260131"
+            f.radLotFl_Normal.Checked = True
+            Assert.Equal(0, FK02.FK02_Search_Souko("Z51", False, FK02.FK02Siyokbn.SiyoAll, ""))
+            f.GetType().GetField("m_Souko", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(f, FK02.gusrFK02_Souko)
+
+            CallForm(f, "HensuuClear_On_DataInput", New Object() {})
+            Dim msg() As Object = {""}
+            Assert.True(CInt(CallForm(f, "GetMeisaiData", msg)) = 0, CStr(msg(0)))
+            Dim args() As Object = {FieldOf(f, "m_Meisai"), ""}
+            Assert.True(CInt(CallForm(f, "SetSpdFromList", args)) = 0, CStr(args(1)))
+
+            Dim spdInfo As Object = FieldOf(f, "m_SpdInfo")
+            Dim flds As Array = CType(spdInfo.GetType().GetField("Fld").GetValue(spdInfo), Array)
+            Dim cell = Function(i As Integer) As Decimal
+                           Dim fld As Object = flds.GetValue(i)
+                           Return SpdComm.GetCellValue_Decimal(f.spd1_Main, CInt(fld.GetType().GetField("Dan").GetValue(fld)), CInt(fld.GetType().GetField("Retu").GetValue(fld)))
+                       End Function
+            '単位重量（9）はマスタの値のまま
+            Assert.Equal(2.5D, cell(9))
+
+            '帳簿 7 本 / 7 → 棚卸 9 本: 棚卸重量（13）は 7 + 2 × 2.5
+            Dim tana As Object = flds.GetValue(12)
+            SpdComm.SetCellValue_Decimal(f.spd1_Main, CInt(tana.GetType().GetField("Dan").GetValue(tana)), CInt(tana.GetType().GetField("Retu").GetValue(tana)), 9D)
+            CallForm(f, "SpdInput_On_TanaSur", New Object() {0})
+            Assert.Equal(12D, cell(13))
+        End Using
     End Sub
 
     <Fact>
