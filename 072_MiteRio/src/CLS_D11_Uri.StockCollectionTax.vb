@@ -70,15 +70,13 @@ Partial Public Class CLS_D11_Uri
             SqlSb.AppendLine(" D08_SYUKKA AS D08 ")
             SqlSb.AppendLine(" INNER JOIN C06_DENKU AS C06 ON ")
             SqlSb.AppendLine("  (D08.DENKU_CD = C06.DENKU_CD AND ")
-            ' The master joins match on FK01.gstrKaiCd, while the shipment rows are filtered on
-            ' PI_KaisyaCd. Rows appear only when both codes name the same company.
-            SqlSb.AppendLine("   C06.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "') ")
+            SqlSb.AppendLine("   C06.KAISYA_CD = '" & Replace(PI_KaisyaCd, "'", "''") & "') ")
             SqlSb.AppendLine(" INNER JOIN M52_HIN AS M52 ON ")
             SqlSb.AppendLine("  (D08.HIN_CD = M52.HIN_CD AND ")
-            SqlSb.AppendLine("   M52.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "') ")
+            SqlSb.AppendLine("   M52.KAISYA_CD = '" & Replace(PI_KaisyaCd, "'", "''") & "') ")
             SqlSb.AppendLine(" LEFT JOIN M62_HIN_SYU AS M62 ON ")
             SqlSb.AppendLine("  (D08.HIN_SYU_CD = M62.HIN_SYU_CD AND ")
-            SqlSb.AppendLine("   M62.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "') ")
+            SqlSb.AppendLine("   M62.KAISYA_CD = '" & Replace(PI_KaisyaCd, "'", "''") & "') ")
             SqlSb.AppendLine("WHERE ")
             SqlSb.AppendLine(" D08.SYUKKA_DATA_NO = " & PI_SyukkaDataNo & " AND ")
             ' Lines with a blank warehouse or item code, a zero sign factor, or an item not marked
