@@ -347,6 +347,7 @@ Partial Public Class CLS_D11_Uri
             KAZEI_RM = ""
             SIRSK_RM = ""
             Hin_JIGYOU_CD = ""
+            Hin_JUR_HSU_FL = Nothing
             Hin_KAZEI_URICD = ""
             Hin_KAZEI_SIRCD = ""
             Hin_JISYA_TASYA_FL = FKDef.genmJisyaTasyaFl.Jisya
