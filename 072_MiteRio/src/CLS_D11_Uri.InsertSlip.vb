@@ -65,7 +65,7 @@ Partial Public Class CLS_D11_Uri
     Public Function WriteFromList(ByRef PI_HdList As List(Of gtypUriHd), ByVal PI_MntYmd As String, _
                                   ByVal PI_CanCommit As Boolean, ByRef PO_ErrMsg As String, ByRef PO_SaiWrnMsg As String, Optional ByVal PI_AutoUpdate_JyuSyukkaFl As Boolean = True) As Integer
         ' Applies each slip's add, update or delete instruction in list order and returns 0 only
-        ' if every slip succeeds. Only update and delete pass -100 or -150 through. Other failures
+        ' if every slip succeeds. -100 or -150 from a slip is passed through. Other failures
         ' return -255 with PO_ErrMsg set.
         Const THIS_METHOD_NAME As String = "WriteFromList"
         Dim RET As Integer = -255
@@ -111,15 +111,14 @@ Partial Public Class CLS_D11_Uri
                         If PI_HdList(idx).DEN_NO = 999999999 Then
                             '請求時一括消費税伝票の追加
                             INI_RET = Me.InsertOneDenpyo_IkkatuZei(PI_HdList(idx), PI_MntYmd, False, PO_ErrMsg, PO_SaiWrnMsg, True)
-                            ' For an add, any nonzero result leaves RET at -255. Unlike the update
-                            ' and delete branches below, a -100 or -150 from an add is not passed
-                            ' to the caller.
+                            If INI_RET = -100 OrElse INI_RET = -150 Then RET = INI_RET
                             If INI_RET <> 0 Then
                                 Exit Try
                             End If
                         Else
                             '通常伝票の追加
                             INI_RET = Me.InsertOneDenpyo(PI_HdList(idx), PI_MntYmd, False, PO_ErrMsg, PO_SaiWrnMsg, PI_AutoUpdate_JyuSyukkaFl)
+                            If INI_RET = -100 OrElse INI_RET = -150 Then RET = INI_RET
                             If INI_RET <> 0 Then
                                 Exit Try
                             End If
