@@ -408,4 +408,21 @@ Public Class D11Tests
             Assert.NotEqual("", CStr(args(1)))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub Screen_switches_a_new_slip_to_cash_and_its_lines_to_the_cash_slip_kind()
+        '伝票単位・外税の得意先は現金/掛を選べる
+        FK01.gcnnMain.RunSql("UPDATE M32_TOKSK SET TAX_PROC_FL = 1 WHERE KAISYA_CD = '0001' AND TOKSK_CD = 'TD11T'")
+        Using dlg As New Dialogs(), f As Form = NewForm()
+            EnterCustomer(f)
+            TypeCell(f, 0, FLD_HIN_CD, "TD11HINA")
+            Assert.Equal("510", GetCellStr(f, 0, FLD_DENKU_CD))
+            '現金をクリック: 明細の伝区は現金の 520 に。未入力の行(最終行)も、次に打つ明細のために 520 に
+            Ctl(Of RadioButton)(f, "radGenkakeFl_Cash").PerformClick()
+            Assert.Empty(dlg.Texts)
+            Assert.Equal(ModeOf(f, "Add_2"), FieldOf(f, "m_Mode"))
+            Assert.Equal("520", GetCellStr(f, 0, FLD_DENKU_CD))
+            Assert.Equal("520", GetCellStr(f, 3, FLD_DENKU_CD))
+        End Using
+    End Sub
 End Class
