@@ -102,6 +102,72 @@ Public Class D55Tests
         Assert.Equal(nos, found)
     End Sub
 
+    ''' <summary>画面が開く MessageBox を閉じ、その文を残す（閉じなければテストが止まる）</summary>
+    Private Shared Function CloseMessageBoxes(ByVal PO_Texts As List(Of String)) As System.Windows.Forms.Timer
+        Dim tm As New System.Windows.Forms.Timer With {.Interval = 100}
+        AddHandler tm.Tick, Sub()
+                                For Each fm As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms
+                                    If fm.Visible AndAlso fm.GetType().Name.Contains("MessageBox") AndAlso fm.DialogResult = System.Windows.Forms.DialogResult.None Then
+                                        Dim fi As System.Reflection.FieldInfo = fm.GetType().GetField("msgbox_text", System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.NonPublic)
+                                        PO_Texts.Add(If(fi Is Nothing, fm.Text, CStr(fi.GetValue(fm))))
+                                        fm.DialogResult = System.Windows.Forms.DialogResult.OK
+                                        Exit For
+                                    End If
+                                Next
+                            End Sub
+        tm.Start()
+        Return tm
+    End Function
+
+    <Fact>
+    Public Sub Clearing_the_completed_quantity_writes_zero_into_the_line()
+        Const C_FLAGS As System.Reflection.BindingFlags = System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.NonPublic
+        Dim keep() As String = {FK01.gstrPgID, FK01.gstrMyPgIniFullPath}
+        Dim keepAdd() As String = FK01.gstrAddParam
+        Dim keepKyoka As Integer = FK01.glngKyokaKbn
+        Dim msgs As New List(Of String)
+        Try
+            FK01.gstrPgID = "D55"
+            FK01.gstrAddParam = New String() {}
+            FK01.glngKyokaKbn = FK01.GC_KENGEN_MASK_ALL
+            FK01.gstrMyPgIniFullPath = IO.Path.Combine(ProgramRunner.RootDir, "Temp", "D55Test.ini")
+            '在庫を持つ品の検収明細と、その台帳(整備残 5)
+            Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.RunSql("UPDATE M52_HIN SET ZAIKO_YOUHI = 1 WHERE KAISYA_CD = '0001' AND HIN_CD = 'TD55HINA'"))
+            Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.RunSql("INSERT INTO R31_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD, DEN_BNR_CD, DATA_NO, MEI_SEQ, SUR, MI_SEIBI_SUR, INOUT_YMD, DEN_YMD) VALUES " &
+                                 "('0001', 'TD55', 'TD55HINA', 'E', 997101, 1, 5, 5, '20980101', '20980101')"))
+            Using tm As System.Windows.Forms.Timer = CloseMessageBoxes(msgs), f As New FRM_D55_001()
+                f.Show()
+                Dim t As Type = f.GetType()
+                Dim txtKensyuNo As Ctl_GcColorText = CType(If(t.GetField("txtKensyuNo", C_FLAGS), t.GetField("_txtKensyuNo", C_FLAGS)).GetValue(f), Ctl_GcColorText)
+                '検収No を打って Enter(Validating)、新規の明細を検収から作る
+                txtKensyuNo.Text = "997101"
+                txtKensyuNo.Modified = True
+                t.GetMethod("txtKensyuNo_Validating", C_FLAGS).Invoke(f, {txtKensyuNo, Nothing})
+                t.GetMethod("SubModeAdd_2", C_FLAGS).Invoke(f, Nothing)
+                Assert.True("Add_2" = t.GetField("m_Mode", C_FLAGS).GetValue(f).ToString(), String.Join(" / ", msgs))
+                '1 行目の完了数のセルを開き、数を消して確定する
+                Dim spdInfo As Object = t.GetField("m_SpdInfo", C_FLAGS).GetValue(f)
+                Dim fld As Object = CType(spdInfo.GetType().GetField("Fld").GetValue(spdInfo), Array).GetValue(5)   '5 = D55SPD_COLDEFINE.SURYO(完了数)
+                Dim row As Integer = CInt(fld.GetType().GetField("Dan").GetValue(fld))
+                Dim col As Integer = CInt(fld.GetType().GetField("Retu").GetValue(fld))
+                Dim spd As FarPoint.Win.Spread.SheetView = CType(If(t.GetField("spd1_Main", C_FLAGS), t.GetField("_spd1_Main", C_FLAGS)).GetValue(f), FarPoint.Win.Spread.SheetView)
+                SpdComm.SetCellValue_Decimal(spd, row, col, 3D)
+                t.GetMethod("ShowEditor", C_FLAGS).Invoke(f, {row, col, True})
+                Dim ed As Ctl_GcColorNum = TryCast(t.GetField("m_curEditor", C_FLAGS).GetValue(f), Ctl_GcColorNum)
+                Assert.NotNull(ed)
+                Assert.Equal(3D, ed.Value.GetValueOrDefault())
+                ed.Text = ""
+                t.GetMethod("CellUpdateFromEditor", C_FLAGS).Invoke(f, {Nothing})
+                Assert.Empty(msgs)
+                Assert.Equal(0D, SpdComm.GetCellValue_Decimal(spd, row, col))
+                f.Close()
+            End Using
+        Finally
+            FK01.gstrPgID = keep(0) : FK01.gstrMyPgIniFullPath = keep(1) : FK01.gstrAddParam = keepAdd
+            FK01.glngKyokaKbn = keepKyoka
+        End Try
+    End Sub
+
     <Fact>
     Public Sub A_date_before_the_input_range_is_refused()
         Dim keep As String = FK01.gunyINP_MIN_YMD
