@@ -550,11 +550,10 @@ Partial Public Class CLS_D53_Kensyu
             sql.AppendLine(" '" & Replace(gstrInpMan, "'", "''") & "' AS INPMAN ")
             sql.AppendLine("FROM ")
             sql.AppendLine(" D53_KENSYU_HD AS D53 ")
-            ' The detail, repair and item tables are filtered by gstrKaiCd, while the header is
-            ' filtered by PI_KaisyaCd.
+            ' The header, detail, repair and item tables are all filtered by PI_KaisyaCd.
             sql.AppendLine(" INNER JOIN D54_KENSYU_BD AS D54 ON ")
             sql.AppendLine("  (D54.KENSYU_DATA_NO = D53.KENSYU_DATA_NO AND ")
-            sql.AppendLine("   D54.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "') ")
+            sql.AppendLine("   D54.KAISYA_CD = '" & Replace(PI_KaisyaCd, "'", "''") & "') ")
             ' Repair rows are summed per inspection line first, so a line with several repair rows
             ' still yields one ledger row.
             sql.AppendLine(" LEFT JOIN ( ")
@@ -565,7 +564,7 @@ Partial Public Class CLS_D53_Kensyu
             sql.AppendLine("  FROM ")
             sql.AppendLine("   D54_KENSYU_BD_SEIBI ")
             sql.AppendLine("  WHERE ")
-            sql.AppendLine("   KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' ")
+            sql.AppendLine("   KAISYA_CD = '" & Replace(PI_KaisyaCd, "'", "''") & "' ")
             sql.AppendLine("  GROUP BY ")
             sql.AppendLine("   KENSYU_DATA_NO,KENSYU_MEI_SEQ ")
             sql.AppendLine("  ) AS KBS ON ")
@@ -575,7 +574,7 @@ Partial Public Class CLS_D53_Kensyu
             ' so such lines are never booked.
             sql.AppendLine(" INNER JOIN M52_HIN AS M52 ON ")
             sql.AppendLine("  (D54.HIN_CD = M52.HIN_CD AND ")
-            sql.AppendLine("   M52.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "') ")
+            sql.AppendLine("   M52.KAISYA_CD = '" & Replace(PI_KaisyaCd, "'", "''") & "') ")
             sql.AppendLine("WHERE ")
             ' PI_DataNo is an Integer, so it is joined into the SQL text without quotes.
             sql.AppendLine(" D53.KENSYU_DATA_NO = " & PI_DataNo & " AND ")
