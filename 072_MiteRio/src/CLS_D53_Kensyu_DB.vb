@@ -504,7 +504,7 @@ Partial Public Class CLS_D53_Kensyu
             ' passes the joins and filters below, nothing is inserted.
             mSelectSB.AppendLine("SELECT ")
             ' The WHERE clause pins D53.KAISYA_CD to PI_KaisyaCd, so rows carry that company,
-            ' while the D54 and M52 joins filter on gstrKaiCd.
+            ' and the D54 and M52 joins filter on it too.
             mSelectSB.AppendLine(" D53.KAISYA_CD, ")
             mSelectSB.AppendLine(" D53.SOUKO_CD, ")
             mSelectSB.AppendLine(" D54.HIN_CD, ")
@@ -538,7 +538,7 @@ Partial Public Class CLS_D53_Kensyu
             mSelectSB.AppendLine(" D53_KENSYU_HD AS D53 ")
             mSelectSB.AppendLine(" INNER JOIN D54_KENSYU_BD AS D54 ON ")
             mSelectSB.AppendLine("  (D54.KENSYU_DATA_NO = D53.KENSYU_DATA_NO AND ")
-            mSelectSB.AppendLine("   D54.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "') ")
+            mSelectSB.AppendLine("   D54.KAISYA_CD = '" & Replace(PI_KaisyaCd, "'", "''") & "') ")
             mSelectSB.AppendLine(" LEFT JOIN ( ")
             mSelectSB.AppendLine("  SELECT ")
             mSelectSB.AppendLine("   KENSYU_DATA_NO, ")
@@ -547,7 +547,7 @@ Partial Public Class CLS_D53_Kensyu
             mSelectSB.AppendLine("  FROM ")
             mSelectSB.AppendLine("   D54_KENSYU_BD_SEIBI ")
             mSelectSB.AppendLine("  WHERE ")
-            mSelectSB.AppendLine("   KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' ")
+            mSelectSB.AppendLine("   KAISYA_CD = '" & Replace(PI_KaisyaCd, "'", "''") & "' ")
             mSelectSB.AppendLine("  GROUP BY ")
             mSelectSB.AppendLine("   KENSYU_DATA_NO,KENSYU_MEI_SEQ ")
             mSelectSB.AppendLine("  ) AS KBS ON ")
@@ -557,7 +557,7 @@ Partial Public Class CLS_D53_Kensyu
             ' out of the ledger.
             mSelectSB.AppendLine(" INNER JOIN M52_HIN AS M52 ON ")
             mSelectSB.AppendLine("  (D54.HIN_CD = M52.HIN_CD AND ")
-            mSelectSB.AppendLine("   M52.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "') ")
+            mSelectSB.AppendLine("   M52.KAISYA_CD = '" & Replace(PI_KaisyaCd, "'", "''") & "') ")
             mSelectSB.AppendLine("WHERE ")
             ' PI_DataNo is an Integer, so it is written as a bare number.
             mSelectSB.AppendLine(" D53.KENSYU_DATA_NO = " & PI_DataNo & " AND ")
