@@ -194,6 +194,36 @@ Public Class D53Tests
         End Using
         Assert.Equal(hd.KENSYU_DATA_NO, FK03Ken.m_SansyoInfo.SelLst(0).KENSYU_DATA_NO)
     End Sub
+    <Fact>
+    Public Sub Reading_a_slip_leaves_out_the_service_lines_of_another_company_with_the_same_data_number()
+        'データ番号は会社ごとに振られるので、別会社(9999)にも同じ番号の検収伝票と整備詳細がありうる
+        Dim cls As New CLS_D53_Kensyu(FK01.gcnnMain)
+        Dim hd As New CLS_D53_Kensyu.gtypKensyuHd
+        hd.Initialize()
+        hd.KAISYA_CD = "0001" : hd.TOKSK_CD = C_TOK : hd.GENBA_CD = C_GEN : hd.SOUKO_CD = "TD53"
+        hd.HENK_YMD = m_Ymd : hd.KENSYU_YMD = m_Ymd : hd.TAN_CD = "9999"
+        Dim bd As New CLS_D53_Kensyu.gtypKensyuBd
+        bd.Initialize()
+        bd.KENSYU_MEI_SEQ = 1 : bd.HIN_CD = "TD53HINA" : bd.HIN_NM1 = "テスト品A" : bd.SUR = 1
+        bd.KousinSiji = CLS_D53_Kensyu.enmKouSiji.Add
+        hd.Bd.Add(bd)
+        Dim msg As String = "", wrn As String = ""
+        Dim noUri As New List(Of CLS_D11_Uri.gtypUriHd)
+        Assert.True(cls.InsertOneDenpyo(hd, noUri, noUri, New List(Of CLS_D13_Henk.gtypHenkyak), Format(Now, "yyyy/MM/dd HH:mm:ss"), True, msg, wrn) = 0, msg)
+        Dim no As Integer = hd.KENSYU_DATA_NO
+        Try
+            FK01.gcnnMain.RunSql("INSERT INTO D53_KENSYU_HD (KAISYA_CD, KENSYU_DATA_NO, TOKSK_CD) VALUES ('9999', " & no & ", 'OTHER')")
+            FK01.gcnnMain.RunSql("INSERT INTO D54_KENSYU_BD_SEIBI (KAISYA_CD, KENSYU_DATA_NO, KENSYU_MEI_SEQ, KENSYU_LINE_NO, HIN_NM, SUR) VALUES ('9999', " & no & ", 1, 1, N'別会社の整備', 2)")
+            Dim got As New CLS_D53_Kensyu.gtypKensyuHd
+            Assert.True(cls.GetOneDenpyo(no, got, msg) = 0, msg)
+            Assert.Equal(1, got.Bd.Count)
+            Assert.Equal(0, got.Bd(0).Bd_Seibi.Count)
+        Finally
+            FK01.gcnnMain.RunSql("DELETE FROM D54_KENSYU_BD_SEIBI WHERE KAISYA_CD = '9999' AND KENSYU_DATA_NO = " & no)
+            FK01.gcnnMain.RunSql("DELETE FROM D53_KENSYU_HD WHERE KAISYA_CD = '9999' AND KENSYU_DATA_NO = " & no)
+        End Try
+    End Sub
+
     Private Shared Iterator Function Inside(ByVal PI_Ctl As Control) As IEnumerable(Of Control)
         For Each c As Control In PI_Ctl.Controls
             Yield c
