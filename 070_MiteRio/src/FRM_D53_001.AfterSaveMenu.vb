@@ -186,10 +186,12 @@ Partial Public Class FRM_D53_001
             bPgEntried = True
 
             '戻り値：　Nothing:エラー　else:OK
-            If System.Diagnostics.Process.Start(sExeFullPath, sParam) Is Nothing Then
+            Dim prcMst As System.Diagnostics.Process = System.Diagnostics.Process.Start(sExeFullPath, sParam)
+            If prcMst Is Nothing Then
                 sErr = "『" & PI_MstPgName & "』の起動に失敗しました。"
                 Exit Try
             End If
+            prcMst.Dispose()
             bCallDllOK = True
 
             'PGID確認
