@@ -2514,10 +2514,12 @@ Public Class FRM_D53_005
             ' From here, a failure must clear the entry again, which Finally does.
             blnEntried = True
 
-            If Process.Start(WW_ITM_Cd, WW_CmdLine) Is Nothing Then
+            Dim prcMst As System.Diagnostics.Process = Process.Start(WW_ITM_Cd, WW_CmdLine)
+            If prcMst Is Nothing Then
                 strMsg = "『" & PI_MstPgName & "』の起動に失敗しました。"
                 Exit Sub
             End If
+            prcMst.Dispose()
             blnKick = True
 
             bgwKick_NoWait.RunWorkerAsync()
