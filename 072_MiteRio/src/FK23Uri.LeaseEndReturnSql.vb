@@ -161,7 +161,7 @@ Partial Public Module FK23Uri
         ' terminal and company, and also rows with no M32T or M32S match, so those two left joins
         ' act as inner joins.
         SbDefault.AppendLine(" INNER JOIN WF34_TOKSK AS WF34 ON ")
-        SbDefault.AppendLine("   WF34.SEQSK_CD = M32S.SEQSK_CD AND ")
+        SbDefault.AppendLine("   WF34.SEQSK_CD = M32S.TOKSK_CD AND ")
         SbDefault.AppendLine("   WF34.TANID = '" & Replace(gstrTanmatu, "'", "''") & "' AND ")
         SbDefault.AppendLine("   WF34.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "'")
 
