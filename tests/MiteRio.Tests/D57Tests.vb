@@ -41,6 +41,7 @@ Public Class D57Tests
         FK01.gcnnMain.RunSql("DELETE FROM D54_KENSYU_BD WHERE KAISYA_CD = '0001' AND KENSYU_DATA_NO = " & C_KEN_DATA_NO)
         FK01.gcnnMain.RunSql("DELETE FROM D53_KENSYU_HD WHERE KAISYA_CD = '0001' AND KENSYU_DATA_NO = " & C_KEN_DATA_NO)
         FK01.gcnnMain.RunSql("DELETE FROM M32_TOKSK WHERE KAISYA_CD = '0001' AND TOKSK_CD = '" & C_TOK & "'")
+        FK01.gcnnMain.RunSql("DELETE FROM M35_GENBA_IDLE_KIKAN WHERE KAISYA_CD = '0001' AND TOKSK_CD = '" & C_TOK & "'")
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -127,6 +128,55 @@ Public Class D57Tests
         Assert.Equal(0, cls.DeleteOneDenpyo(rd, FK01.gcnnMain.GetSvrTime(False), True, msg))
         rd.Initialize()
         Assert.Equal(15, cls.GetOneDenpyo(hd.SEIBIURI_DATA_NO, rd, msg))
+    End Sub
+
+    ''' <summary>現場・倉庫で検索すると、その現場・倉庫の伝票だけが見つかる(コードが前に並ぶ他の現場・倉庫の伝票は出ない)</summary>
+    <Fact>
+    Public Sub Search_by_site_or_warehouse_finds_only_that_site_or_warehouse()
+        Dim cls As New CLS_D57_SeibiUri(FK01.gcnnMain)
+        Dim msg As String = "", wrn As String = ""
+        Dim uri As New List(Of CLS_D11_Uri.gtypUriHd)
+        FK01.gcnnMain.RunSql("UPDATE D53_KENSYU_HD SET GENBA_CD = 'TD57G1', SOUKO_CD = '9971' WHERE KAISYA_CD = '0001' AND KENSYU_DATA_NO = " & C_KEN_DATA_NO)
+        Dim hd As New CLS_D57_SeibiUri.gtypSeibiUriHd
+        hd.Initialize()
+        hd.KAISYA_CD = "0001" : hd.KENSYU_DATA_NO = C_KEN_DATA_NO : hd.URI_YMD = m_Ymd : hd.TAN_CD = "9999"
+        hd.INPMAN = "9999" : hd.D53_TOKSK_CD = C_TOK : hd.M32_SEQSK_CD = C_TOK
+        hd.Bd.Add(MakeBd(1, 2, 1000))
+        Assert.Equal(0, cls.InsertOneDenpyo(hd, uri, FK01.gcnnMain.GetSvrTime(False), True, msg, wrn))
+
+        Dim lst As New List(Of CLS_D57_SeibiUri.gtypSeibiUriHd)
+        cls.m_Joken.Initialize()
+        cls.m_Joken.TokskCd = C_TOK
+        cls.m_Joken.GenbaCd = "TD57G1"
+        Assert.Equal(0, cls.GetDenpyoLst(lst, msg, True))
+        Assert.Equal(1, lst.Count)
+        '同じ得意先の別の現場
+        lst.Clear()
+        cls.m_Joken.GenbaCd = "TD57G2"
+        Assert.Equal(CInt(Com01Def.Com01Err.Inv), cls.GetDenpyoLst(lst, msg, True))
+        Assert.Equal(0, lst.Count)
+        '別の倉庫
+        cls.m_Joken.Initialize()
+        cls.m_Joken.TokskCd = C_TOK
+        cls.m_Joken.SoukoCd = "9972"
+        Assert.Equal(CInt(Com01Def.Com01Err.Inv), cls.GetDenpyoLst(lst, msg, True))
+        Assert.Equal(0, lst.Count)
+    End Sub
+
+    ''' <summary>現場別遊休期間は、その現場の分だけを読む(現場コードを含む別の現場の期間は入らない)</summary>
+    <Fact>
+    Public Sub Idle_periods_of_a_site_leave_out_other_sites_whose_code_contains_it()
+        FK01.gcnnMain.RunSql("INSERT INTO M35_GENBA_IDLE_KIKAN (KAISYA_CD, TOKSK_CD, GENBA_CD, IDLE_KIKAN_FROM, IDLE_KIKAN_TO) VALUES " &
+                             "('0001', '" & C_TOK & "', 'G1', '20240801', '20240810'), ('0001', '" & C_TOK & "', 'G10', '20240901', '20240930')")
+        Dim cls As New CLS_M35_GenbaIdleKikan(FK01.gcnnMain)
+        Dim lst As New List(Of CLS_M35_GenbaIdleKikan.gtypGenbaIdleKikan)
+        Dim msg As String = ""
+        cls.m_Joken.Initialize()
+        cls.m_Joken.TokskCd = C_TOK
+        cls.m_Joken.GenbaCd = "G1"
+        Assert.True(cls.GetGenbaIdleKikan(lst, msg) >= 0, msg)
+        Assert.Equal(1, lst.Count)
+        Assert.Equal("20240810", lst(0).IDLE_KIKAN_TO.Trim())
     End Sub
 
     ''' <summary>無い伝票Noは「該当なし」(画面は Com01Err.Inv で新規とみなす)</summary>
