@@ -285,8 +285,7 @@ Partial Public Class CLS_M32_Toksk
                 Else    ' 都度請求の場合
 
                     '▼ 都度請求 用 回収方法コードが未指定ならエラー
-                    If PI_Struct.KAISYU_CD_TUDO = "" Then
-                        ' This compares without Trim, unlike the other required-field checks.
+                    If PI_Struct.KAISYU_CD_TUDO.Trim = "" Then
                         Dim errStr As New MstDef.gtypMstErrCheck
                         errStr.SetValue("KAISYU_CD_TUDO", "都度請求用の回収方法コードを設定してください")
                         strErrLst.Add(errStr)
