@@ -1529,7 +1529,8 @@ Public Class FRM_FK02_002
     '備考　　　：
     '******************************************************************************
     Private Sub spdMain_CellDoubleClick(ByVal sender As Object, ByVal e As FarPoint.Win.Spread.CellClickEventArgs) Handles spdMain.CellDoubleClick
-        ' A double-click confirms whatever row is active, exactly like the OK button.
+        ' A double-click on a row confirms the active row, exactly like the OK button.
+        If e.ColumnHeader Then Exit Sub
         Call btnOk_Click(Nothing, Nothing)
     End Sub
 
