@@ -326,6 +326,7 @@ Partial Public Class FRM_FK02_001
 #Region "Spread"
     Private Sub spdMain_CellDoubleClick(ByVal sender As System.Object, ByVal e As FarPoint.Win.Spread.CellClickEventArgs) Handles spdMain.CellDoubleClick
         ' A double-click acts as OK. Sender and e are Nothing, so btnOk_Click must not use them.
+        If e.ColumnHeader Then Exit Sub
         Me.btnOk_Click(Nothing, Nothing)
     End Sub
 
