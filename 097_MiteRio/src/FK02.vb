@@ -4162,6 +4162,7 @@ Public Module FK02
     Public Sub SetGenbaRec(ByRef PI_dtRow As DataRow, ByRef PO_GenbaRec As gtypGenba_Rec)
 
         PO_GenbaRec.Initialize()
+        PO_GenbaRec.TOKSK_CD = CStr(PI_dtRow("TOKSK_CD")).Trim
         PO_GenbaRec.GENBA_CD = CStr(PI_dtRow("GENBA_CD")).Trim
         PO_GenbaRec.GENBA_NM1 = CStr(PI_dtRow("GENBA_NM1")).Trim
         PO_GenbaRec.GENBA_NM2 = CStr(PI_dtRow("GENBA_NM2")).Trim
