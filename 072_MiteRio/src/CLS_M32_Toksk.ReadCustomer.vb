@@ -577,7 +577,10 @@ Partial Public Class CLS_M32_Toksk
 
             '7．コミット
             If PI_CanCommit = True Then
-                m_Com01.Commit()
+                If m_Com01.Commit() <> Com01Def.Com01Err.Ok Then
+                    PO_ErrMsg = "トランザクションのコミットに失敗しました。"
+                    Exit Function
+                End If
                 ' Clearing blnBegin after the commit stops Finally from rolling back committed
                 ' work.
                 blnBegin = False
