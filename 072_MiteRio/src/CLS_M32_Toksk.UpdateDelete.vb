@@ -464,7 +464,10 @@ FncSetFromSeqsk_EXT:
             End If
 
             If PI_CanCommit Then
-                m_Com01.Commit()
+                If m_Com01.Commit() <> Com01Def.Com01Err.Ok Then
+                    PO_ErrMsg = "トランザクションのコミットに失敗しました。"
+                    GoTo FncDelete_EXT
+                End If
                 ' Clearing the flag keeps the Finally block from rolling back a transaction that
                 ' has already been committed.
                 blnSelfBeginTranFL = False
