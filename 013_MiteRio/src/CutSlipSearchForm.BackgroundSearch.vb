@@ -251,7 +251,7 @@ Partial Public Class CutSlipSearchForm
                     Else
                         '  →呼び出し元に戻った時に、戻ってきた行を選択するため、行インデックスを保持
                         '単一選択可なら、１件目
-                        If Not m_RefreshOnly_On_Knsk OrElse m_nSelectRowIdx < 0 Then
+                        If Not m_RefreshOnly_On_Knsk OrElse m_nSelectRowIdx < 0 OrElse m_nSelectRowIdx >= .RowCount Then
                             m_nSelectRowIdx = 0
                         End If
                         .SetActiveCell(m_nSelectRowIdx, 0)
