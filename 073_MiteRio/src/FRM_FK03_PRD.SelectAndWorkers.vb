@@ -287,7 +287,7 @@ Partial Public Class FRM_FK03_PRD
                         Call SelectRowsAllOrNone(True)
                     Else
                         '復数選択不可
-                        If Not m_RefreshOnly_On_Knsk OrElse m_nSelectRowIdx < 0 Then
+                        If Not m_RefreshOnly_On_Knsk OrElse m_nSelectRowIdx < 0 OrElse m_nSelectRowIdx >= .RowCount Then
                             m_nSelectRowIdx = 0 'デフォルトで先頭行を選択
                         End If
                         ' The active cell is set before and after ShowActiveCell. Keep the scroll
