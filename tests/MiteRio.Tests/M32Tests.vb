@@ -212,4 +212,39 @@ Public Class M32Tests
         Assert.Equal({"得意先コード,得意先名１,請求先略名", """TM32A"",""テスト得意先A"",""テスト得意先A""", """TM32B"",""テスト得意先B"",""テスト得意先B"""}, lines)
     End Sub
 
+    ''' <summary>
+    ''' 担当者の参照画面(FRM_FK02_002, 営業担当者欄の F4): 列見出しをダブルクリックしても(列幅を変えようとして)行は選ばれず、画面は開いたまま。
+    ''' キャンセルで閉じると、何も選ばれていない(100)
+    ''' </summary>
+    <Fact>
+    Public Sub Staff_lookup_picks_no_row_when_a_column_header_is_double_clicked()
+        Dim openAfter As Boolean = False, seen As Boolean = False
+        Dim limit As DateTime = Now.AddSeconds(30)
+        Dim tm As New Timer With {.Interval = 200}
+        AddHandler tm.Tick, Sub()
+                                If Now > limit Then tm.Stop()
+                                For Each fm As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                    Dim dlg As FRM_FK02_002 = TryCast(fm, FRM_FK02_002)
+                                    If dlg Is Nothing OrElse Not dlg.Visible OrElse dlg.spdMain.ActiveSheet.RowCount = 0 Then Continue For
+                                    tm.Stop()
+                                    seen = True
+                                    '1列目の見出しの中ほどをダブルクリック
+                                    Dim spd As FarPoint.Win.Spread.FpSpread = dlg.spdMain
+                                    Dim geo As Object = GetType(FarPoint.Win.Spread.FpSpread).GetProperty("Geo", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(spd)
+                                    Dim col0() As Integer = DirectCast(geo.GetType().GetField("Cols").GetValue(geo), List(Of Integer())).Find(Function(c) c(2) > 8)
+                                    Dim top As Integer = DirectCast(geo.GetType().GetField("Cells").GetValue(geo), Drawing.Rectangle).Top
+                                    Dim pt As New Drawing.Point(col0(1) + col0(2) \ 2, (top + CInt(geo.GetType().GetField("Y0").GetValue(geo))) \ 2)
+                                    GetType(Control).GetMethod("OnMouseDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(spd, {New MouseEventArgs(MouseButtons.Left, 2, pt.X, pt.Y, 0)})
+                                    Application.DoEvents()
+                                    openAfter = dlg.Visible AndAlso dlg.DialogResult = DialogResult.None
+                                    dlg.btnCancel.PerformClick()
+                                    Exit For
+                                Next
+                            End Sub
+        tm.Start()
+        Dim rtn As Integer = FK02.FK02_Search_Tanto("", True)
+        Assert.True(seen, "参照画面が開かない")
+        Assert.True(openAfter, "列見出しのダブルクリックで画面が閉じた")
+        Assert.Equal(100, rtn)
+    End Sub
 End Class
