@@ -189,7 +189,10 @@ Partial Public Class CLS_D06_Jyu
             ' Commit happens before the numbering warning, so the warning never affects the result
             ' or the stored data.
             If PI_CanCommit Then
-                m_Com01.Commit()
+                If m_Com01.Commit() <> Com01Def.Com01Err.Ok Then
+                    PO_ErrMsg = "トランザクションのコミットに失敗しました。"
+                    GoTo ERR_RTN
+                End If
                 bBeginTrans = False
             End If
 
@@ -428,7 +431,10 @@ ERR_RTN:
             End If
 
             If PI_CanCommit Then
-                m_Com01.Commit()
+                If m_Com01.Commit() <> Com01Def.Com01Err.Ok Then
+                    PO_ErrMsg = "トランザクションのコミットに失敗しました。"
+                    GoTo ERR_RTN
+                End If
                 bBeginTrans = False
             End If
 
@@ -590,7 +596,10 @@ ERR_RTN:
             End If
 
             If PI_CanCommit Then
-                m_Com01.Commit()
+                If m_Com01.Commit() <> Com01Def.Com01Err.Ok Then
+                    PO_ErrMsg = "トランザクションのコミットに失敗しました。"
+                    GoTo ERR_RTN
+                End If
                 bBeginTrans = False
             End If
 
