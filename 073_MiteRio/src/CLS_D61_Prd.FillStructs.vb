@@ -337,7 +337,10 @@ Partial Public Class CLS_D61_Prd
 
             If PI_CanCommit Then
                 'コミット
-                Me.m_Com01.Commit()
+                If Me.m_Com01.Commit() <> Com01Def.Com01Err.Ok Then
+                    PO_ErrMsg = "トランザクションのコミットに失敗しました。"
+                    Exit Try
+                End If
                 ' Clearing the flag after Commit keeps Finally from rolling back. If Commit
                 ' throws, the flag is still set, and the rollback runs.
                 IsTransStart = False

@@ -236,7 +236,10 @@ Partial Public Class CLS_D61_Prd
 			'   コミット
 			'+++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++
 			If PI_CanCommit Then
-				Me.m_Com01.Commit()
+				If Me.m_Com01.Commit() <> Com01Def.Com01Err.Ok Then
+					PO_ErrMsg = "トランザクションのコミットに失敗しました。"
+					Exit Try
+				End If
 				' Clearing the flag after Commit keeps Finally from rolling back committed work.
 				TranStartFl = False
 			End If
@@ -528,7 +531,10 @@ Partial Public Class CLS_D61_Prd
 			'   コミット
 			'+++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++
 			If PI_CanCommit Then
-				Me.m_Com01.Commit()
+				If Me.m_Com01.Commit() <> Com01Def.Com01Err.Ok Then
+					PO_ErrMsg = "トランザクションのコミットに失敗しました。"
+					Exit Try
+				End If
 				TranStartFl = False
 			End If
 
@@ -689,7 +695,10 @@ Partial Public Class CLS_D61_Prd
 			'   コミット
 			'+++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++
 			If PI_CanCommit Then
-				Me.m_Com01.Commit()
+				If Me.m_Com01.Commit() <> Com01Def.Com01Err.Ok Then
+					PO_ErrMsg = "トランザクションのコミットに失敗しました。"
+					Exit Try
+				End If
 				TranStartFl = False
 			End If
 
@@ -857,7 +866,10 @@ Partial Public Class CLS_D61_Prd
 			'   コミット
 			'+++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++
 			If PI_CanCommit Then
-				Me.m_Com01.Commit()
+				If Me.m_Com01.Commit() <> Com01Def.Com01Err.Ok Then
+					PO_ErrMsg = "トランザクションのコミットに失敗しました。"
+					Exit Try
+				End If
 				TranStartFl = False
 			End If
 
