@@ -434,4 +434,26 @@ Public Class D61Tests
             FK01.gstrExeDirNm = keep
         End Try
     End Sub
+
+    <Fact>
+    Public Sub A_count_change_on_a_weight_priced_line_without_weight_calculation_prices_the_weight_in_the_grid()
+        Using f As New FRM_D61_001()
+            f.Show()
+            CType(FieldOf(f, "txtKanseihinCd"), Ctl_GcColorText).Text = C_KANSEI
+            CallForm(f, "SubModeAdd_2")
+            '材料行: 重量計算なし(fldId 69 = 0)、重量単価("K")、重量 12.5 を入れてから員数・単価を入力
+            SetCell(f, 0, 69, 0D)
+            SetCellStr(f, 0, 15, "K")
+            SetCell(f, 0, 14, 12.5D)
+            SetCell(f, 0, 13, 3D)
+            SetCell(f, 0, 16, 80D)
+            Dim kbn As Type = f.GetType().GetNestedType("enmSpdOneMeisaiKbn", BindingFlags.NonPublic)
+            CallForm(f, "SpdInput_On_Insu", 0, [Enum].Parse(kbn, "ZaiLine"))
+            '金額(fldId 17) = 重量 12.5 × 単価 80
+            Dim spdInfo As Object = FieldOf(f, "m_SpdInfo")
+            Dim fld As Object = CType(spdInfo.GetType().GetField("Fld").GetValue(spdInfo), Array).GetValue(17)
+            Assert.Equal(1000D, SpdComm.GetCellValue_Decimal(CType(FieldOf(f, "spd1_Main"), FarPoint.Win.Spread.SheetView),
+                                                              CInt(fld.GetType().GetField("Dan").GetValue(fld)), CInt(fld.GetType().GetField("Retu").GetValue(fld))))
+        End Using
+    End Sub
 End Class
