@@ -844,7 +844,7 @@ Public Class FRM_D53_003
 
                     ' The remembered row is reused only when m_RefreshOnly_On_Knsk is set and a
                     ' row was remembered; otherwise the first row becomes active.
-                    If m_RefreshOnly_On_Knsk = False OrElse m_nSelectRowIdx < 0 Then
+                    If m_RefreshOnly_On_Knsk = False OrElse m_nSelectRowIdx < 0 OrElse m_nSelectRowIdx >= .RowCount Then
                         m_nSelectRowIdx = 0
                     End If
                     .SetActiveCell(m_nSelectRowIdx, 0)

@@ -804,7 +804,7 @@ Partial Public Class FRM_FK03_SEB
                         Call SelectRowsAllOrNone(True)
                     Else
                         '   カレントレコード設定
-                        If m_RefreshOnly_On_Knsk = False OrElse m_nSelectRowIdx < 0 Then
+                        If m_RefreshOnly_On_Knsk = False OrElse m_nSelectRowIdx < 0 OrElse m_nSelectRowIdx >= .RowCount Then
                             m_nSelectRowIdx = 0     'ラジオを押された時、常に先頭をアクティブに
                         End If
                         .SetActiveCell(m_nSelectRowIdx, 0)
