@@ -239,7 +239,7 @@ Partial Public Class FRM_D11_001
 
                     '原価フラグチェック
                     '明細の原価フラグが"0"(原価計算区分が指定されていない伝区)以外はヘッダーの原価フラグと一致していること
-                    If m_DenkuUri(intKShIdx).GENKAKE_FL <> genmGenKakeFl.None AndAlso m_DenkuUri(intKShIdx).GENKAKE_FL <> m_Target.GENKAKE_FL Then
+                    If intKShIdx >= 0 AndAlso m_DenkuUri(intKShIdx).GENKAKE_FL <> genmGenKakeFl.None AndAlso m_DenkuUri(intKShIdx).GENKAKE_FL <> m_Target.GENKAKE_FL Then
                         With m_SpdInfo.Fld(fldId.DENKU_CD)
                             PO_ErrRow = intRowSt + .Dan
                             PO_ErrCol = .Retu
