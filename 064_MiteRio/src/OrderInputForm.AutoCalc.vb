@@ -35,8 +35,8 @@ Partial Public Class OrderInputForm
             'ロット情報の初期化
             wLotInf.Initialize()
 
-            ' Every shape formula sits inside this branch. Under any other rounding method
-            ' wTaniJur stays 0, and 0 is written back to PO_TaniJur, even for JurSur.
+            ' Every shape formula sits inside this branch. Under any other rounding method the
+            ' incoming value is kept for every shape.
             If FK01.gunyMARUME_KEI_HOU = FKDef.genmMarumeKeiHou.Jis Then
                 'JIS丸め
                 Select Case PI_JurKeiFl
@@ -143,6 +143,8 @@ Partial Public Class OrderInputForm
                          FKDef.genmJurKeiFl.JurNagasaSur
                         wTaniJur = PO_TaniJur
                 End Select
+            Else
+                wTaniJur = PO_TaniJur
             End If
 
             ' A negative or too-large result is treated like an overflow and returns 0 without a
