@@ -98,9 +98,9 @@ Partial Public Class FRM_D11_001 : Inherits FRM_COM01_001
 
         '//エラーメッセージ用
         Dim ErrMsg As String = ""
-        ' A unit weight is computed only when gunyMARUME_KEI_HOU is Jis. Under any other setting,
-        ' or for any 重量計区分 not handled below, the output becomes 0, replacing the unit weight the
-        ' caller passed in.
+        ' A unit weight is computed only when gunyMARUME_KEI_HOU is Jis. Under any other setting the
+        ' unit weight the caller passed in is kept; for any 重量計区分 not handled below the output
+        ' becomes 0.
         Dim OverFlowFlg As Boolean = False
 
         '//初期化
@@ -205,6 +205,8 @@ Partial Public Class FRM_D11_001 : Inherits FRM_COM01_001
                         '----End 2013/8/2
 
                 End Select
+            Else
+                TaniJur_Calc = PO_TaniJur
             End If
 
             '//制限チェック
