@@ -465,6 +465,8 @@ Partial Public Class FRM_D31_001
 
                 End Select
 
+            Else
+                wkTaniJur = PO_TaniJur
             End If
 
 
