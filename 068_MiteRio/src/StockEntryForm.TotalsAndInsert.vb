@@ -272,8 +272,8 @@ Partial Public Class StockEntryForm
             dHijyu = PI_Hijyu
             uLotInfo.Initialize()
 
-            ' Outside the JIS rounding method no shape is calculated, so the output is 0, even for
-            ' Coil and the shapes that otherwise keep the incoming value.
+            ' Outside the JIS rounding method no shape is calculated, so the incoming value is kept
+            ' for every shape.
             If FK01.gunyMARUME_KEI_HOU = FKDef.genmMarumeKeiHou.Jis Then
                 '重量形態別の自動計算項目設定処理
                 Select Case PI_JurKeiFl
@@ -346,6 +346,8 @@ Partial Public Class StockEntryForm
                         decTaniJyuryo = PO_TaniJur
                 End Select
 
+            Else
+                decTaniJyuryo = PO_TaniJur
             End If
 
             ' The valid range is 0 to 999999.999999. Negative or larger results become 0 without a
