@@ -281,6 +281,8 @@ Partial Public Class FRM_D61_001
                         lngTaniJur = PO_TaniJur
                 End Select
 
+            Else
+                lngTaniJur = PO_TaniJur
             End If
 
             'OVERFLOWチェック
