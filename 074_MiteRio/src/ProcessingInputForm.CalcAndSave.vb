@@ -69,8 +69,7 @@ Partial Public Class ProcessingInputForm
             '-------------------------
             If FK01.gunyMARUME_KEI_HOU = FKDef.genmMarumeKeiHou.Jis Then
                 ' This is reached only under the JIS rounding setting. Under any other setting
-                ' decTaniJur stays 0, and the caller's PO_TaniJur is overwritten with 0 at the
-                ' end, even for the shapes that would otherwise keep the entered value.
+                ' the caller's PO_TaniJur is kept for every shape (the Else below).
                 Select Case PI_JurKeiFl
 
                     ' The density is replaced by density × 3.1416 ÷ 1000, rounded with 4 digits,
@@ -168,6 +167,8 @@ Partial Public Class ProcessingInputForm
                 End Select
 
 
+            Else
+                decTaniJur = PO_TaniJur
             End If
 
 
