@@ -195,4 +195,29 @@ Public Class D41Tests
             Assert.True(f.cboHinSyu.Items.Count > 1)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub Item_unit_weight_is_kept_and_weighs_the_receipt_under_the_start_rounding_method()
+        '丸め計算方式は開始データのまま（0: 四捨五入、JIS ではない）。重量数量（4）の商品Ａは商品マスタの単位重量 2.5 を持つ
+        Seed("UPDATE M52_HIN SET JUR_KEI_FL = 4, TANI_JUR = 2.5 WHERE KAISYA_CD = '0001' AND HIN_CD = 'TD41A'")
+        Using f As Form = New StockEntryForm()
+            f.Show()
+            Ctl(Of Ctl_GcColorCombo)(f, "cboSyoriKbn").SelectedIndex = 1
+            Ctl(Of Ctl_GcColorText)(f, "txtNyuSoukoCd").Text = "Z41"
+            CallForm(f, "EnterAddMode")
+            Assert.Equal(0, FK02.FK02_Search_Hin("TD41A", False, FK02.FK02Siyokbn.SiyoOn, "", "", "", 1, 0, 0, 0, 0, 0, 0))
+            SetCellStr(f, 0, 4, "TD41A")
+            CallForm(f, "SpdInput_On_HinCd_Input", 0, FK02.gusrFK02_Hin, True)
+            '入数 10 を入力（画面のセル入力と同じく SpdInput_On_Insu が重量と数量を計算）
+            SetCell(f, 0, 15, 10D)
+            CallForm(f, "SpdInput_On_Insu", 0, True)
+            Assert.Equal("Ok ", Kousin(f, "DataInsert", True))
+        End Using
+        '単位重量はマスタの 2.5、重量は 10 × 2.5
+        Dim bd As DataTable = Query("SELECT TANI_JUR, JUR FROM D42_NYUSYU_BD WHERE KAISYA_CD = '0001' AND HIN_CD = 'TD41A' AND DATA_NO IN " &
+                                    "(SELECT DATA_NO FROM D41_NYUSYU_HD WHERE KAISYA_CD = '0001' AND NYUSOUKO_CD = 'Z41')")
+        Assert.Equal(1, bd.Rows.Count)
+        Assert.Equal(2.5D, CDec(bd.Rows(0)("TANI_JUR")))
+        Assert.Equal(25D, CDec(bd.Rows(0)("JUR")))
+    End Sub
 End Class
