@@ -2663,6 +2663,7 @@ USE_LASTTANKA_EXIT:
                 strSelect.AppendLine("EXT.JUR_WARI_FL, ")
                 strSelect.AppendLine("EXT.JUR_DEC ")
                 strSelect.AppendLine("FROM ( ")
+                strSelect.AppendLine("SELECT * FROM ( ")
                 strSelect.AppendLine("SELECT TOP 1  ")
                 strSelect.AppendLine("KOUSYU_CD, SUR_WARI_FL, SUR_DEC, JUR_WARI_FL, JUR_DEC  ")
                 strSelect.AppendLine("FROM " & wExtTableID & "")
@@ -2670,8 +2671,9 @@ USE_LASTTANKA_EXIT:
                 strSelect.AppendLine("KOUSYU_CD = '" & Replace(PI_KousyuCd, "'", "''") & "' AND")
                 strSelect.AppendLine("TO_SUNPOU >= " & wSunpou & " AND")
                 strSelect.AppendLine("KAISYA_CD = '" & gstrKaiCd & "' ")
-                strSelect.AppendLine("ORDER BY TO_SUNPOU  ")
+                strSelect.AppendLine("ORDER BY TO_SUNPOU) AS EXT_KOUSYU ")
                 strSelect.AppendLine("UNION ALL")
+                strSelect.AppendLine("SELECT * FROM ( ")
                 strSelect.AppendLine("SELECT TOP 1  ")
                 strSelect.AppendLine("KOUSYU_CD, SUR_WARI_FL, SUR_DEC, JUR_WARI_FL, JUR_DEC  ")
                 strSelect.AppendLine("FROM " & wExtTableID & "")
@@ -2679,7 +2681,7 @@ USE_LASTTANKA_EXIT:
                 strSelect.AppendLine("KOUSYU_CD = '' AND")
                 strSelect.AppendLine("TO_SUNPOU >= " & wSunpou & " AND")
                 strSelect.AppendLine("KAISYA_CD = '" & gstrKaiCd & "' ")
-                strSelect.AppendLine("ORDER BY TO_SUNPOU  ")
+                strSelect.AppendLine("ORDER BY TO_SUNPOU) AS EXT_ALL ")
                 strSelect.AppendLine(") AS EXT")
                 ' DESC puts the row for the given grade code ahead of the fallback row whose
                 ' KOUSYU_CD is blank. So Rows(0) is the grade-specific row whenever both exist.
