@@ -278,4 +278,46 @@ Public Class D31Tests
             '終了(F12)は確認を出すので閉じずに破棄する
         End Using
     End Sub
+
+    <Fact>
+    Public Sub The_form_saves_every_line_of_a_lump_tax_slip_when_its_tax_is_updated()
+        Dim msg As String = "", wrn As String = ""
+        PrepareForm()
+        '支払時一括消費税伝票 (DEN_NO 999999999) を２明細で登録する
+        Dim hd As CLS_D31_Sir.gtypSirHd = NewDenpyo()
+        hd.DEN_NO = 999999999
+        For i As Integer = 0 To 1
+            Dim bd As CLS_D31_Sir.gtypSirBd = hd.Bd(i)
+            bd.DENKU_CD = "995" : bd.KAZEI_CD = "101" : bd.ZEIRIT = 10 : bd.KAIK_IKKATUZEI = 10 * (i + 1)
+            hd.Bd(i) = bd
+        Next
+        Assert.True(m_Cls.InsertOneDenpyo_IkkatuZei(hd, FK01.gcnnMain.GetSvrTime(False), True, msg, wrn, True) = 0, msg)
+        '一括消費税伝票をこの画面で修正できる運用 (SIR_USE_ZEIDENPYU)
+        Dim oldZeiDen As Boolean = FK01.gkinoSIR_USE_ZEIDENPYU
+        FK01.gkinoSIR_USE_ZEIDENPYU = True
+        Try
+            Using f As New FRM_D31_001()
+                f.Show()
+                Dim modeType As Type = f.GetType().GetNestedType("MyMode", BindingFlags.NonPublic)
+                CallForm(f, "SubModeQuickEdit_2", hd.DATA_NO, [Enum].Parse(modeType, "Edit_2"))
+                '両方の明細の備考を書き換え、一括税額更新 (SubDataUpdate_IkkatuZei と同じ順: ReadSpdToList_IkkatuZei →
+                'UpdateSirNewStruct_IkkatuZei → bgwKousin_DoWork)
+                Dim spdInfo As SpdComm2.gtypSpdInfo = CType(FieldOf(f, "m_SpdInfo"), SpdComm2.gtypSpdInfo)
+                Dim fBikou As SpdComm2.gtypSpdFldInfo = spdInfo.Fld(33)
+                f.spd1_Main.Cells(fBikou.Dan, fBikou.Retu).Value = "一行目"
+                f.spd1_Main.Cells(spdInfo.DanSuu + fBikou.Dan, fBikou.Retu).Value = "二行目"
+                Dim a() As Object = {""}
+                Assert.True(CInt(CallForm(f, "ReadSpdToList_IkkatuZei", a)) = 0, CStr(a(0)))
+                a = {""} : Assert.True(CInt(CallForm(f, "UpdateSirNewStruct_IkkatuZei", a)) = 0, CStr(a(0)))
+                Kousin(f, "DataUpdate_IkkatuZei", False)
+            End Using
+        Finally
+            FK01.gkinoSIR_USE_ZEIDENPYU = oldZeiDen
+        End Try
+        Dim ds As DataSet = Nothing
+        FK01.gcnnMain.ExecuteAdapter("SELECT BIKOU FROM D32_SIR_BD WHERE KAISYA_CD = '0001' AND DATA_NO = " & hd.DATA_NO & " ORDER BY MEI_SEQ", ds, "")
+        Assert.Equal(2, ds.Tables(0).Rows.Count)
+        Assert.Equal("一行目", CStr(ds.Tables(0).Rows(0)("BIKOU")).Trim())
+        Assert.Equal("二行目", CStr(ds.Tables(0).Rows(1)("BIKOU")).Trim())
+    End Sub
 End Class
