@@ -320,4 +320,17 @@ Public Class D31Tests
         Assert.Equal("一行目", CStr(ds.Tables(0).Rows(0)("BIKOU")).Trim())
         Assert.Equal("二行目", CStr(ds.Tables(0).Rows(1)("BIKOU")).Trim())
     End Sub
+
+    <Fact>
+    Public Sub The_sale_price_falls_back_to_the_item_master_when_no_shape_price_row_matches()
+        '売上単価 (FK08.GetUriTnk): 鋼種形状単価も品番別単価も無い商品は、商品マスタの標準売上単価になる
+        FK01.gcnnMain.RunSql("UPDATE M52_HIN SET SUR_HURI_TNK_NUKI = 500 WHERE KAISYA_CD = '0001' AND HIN_CD = 'TD31HINA'")
+        Dim arg As New FK08.gtypFK08UriTnkArg
+        arg.Initialize()
+        arg.TOKSK_CD = "TD31T"
+        Dim tnk As Decimal = -1
+        Dim src As FK08.FK08GetUriTnk_SorceTable
+        Assert.Equal(0, FK08.GetUriTnk(arg, "", "TD31HINA", 0, 0, 0, "P", "", "", m_Ymd, 1, 0, FKDef.genmCutTnkKbn.None, tnk, src))
+        Assert.Equal(500D, tnk)
+    End Sub
 End Class
