@@ -211,7 +211,7 @@ Partial Public Class FRM_D31_001
                     Dim bKingkEditable As Boolean = SpdComm.GetCellState_Editable(spd1_Main, RefRow + m_SpdInfo.Fld(32).Dan, m_SpdInfo.Fld(32).Retu)
 
                     '現掛区分が現金、または現掛以外なら、伝票の現掛区分と一致してるかチェック
-                    If m_DenkuSir(kr_idx).GENKAKE_FL = genmGenKakeFl.None OrElse
+                    If kr_idx < 0 OrElse m_DenkuSir(kr_idx).GENKAKE_FL = genmGenKakeFl.None OrElse
                        m_DenkuSir(kr_idx).GENKAKE_FL = m_Target.GENKAKE_FL _
                     Then
                         '現掛区分が現金、または一致してるならOK
