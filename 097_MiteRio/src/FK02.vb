@@ -746,6 +746,9 @@ Public Module FK02
             JIGYOU_RM = ""
 
             PASS = ""
+
+            SOUKO_CD = ""
+            SOUKO_RM = ""
         End Sub
     End Structure
     Public gusrFK02_Tanto As gtypTanto_Rec

@@ -247,6 +247,8 @@ Public Class D21Tests
     Public Sub Stock_line_needs_and_keeps_its_warehouse()
         Seed("INSERT INTO M50_SOUKO (KAISYA_CD, SOUKO_CD, SOUKO_NM, SOUKO_RM, JIGYOU_CD, SIYO_KBN) VALUES ('0001', 'TD21', N'テスト倉庫', N'テスト倉庫', '01', 1)")
         Seed("UPDATE M52_HIN SET ZAIKO_YOUHI = 1 WHERE KAISYA_CD = '0001' AND HIN_CD = 'TD21HINA'")
+        '前の担当者参照が事業所の倉庫を残していても、事業所に倉庫のない担当者の明細には付かない
+        FK02.gusrFK02_Tanto.SOUKO_CD = "TD21"
         Dim msgs As New List(Of String)
         Using tm As New Timer With {.Interval = 100}, f As New FRM_D21_001()
             AddHandler tm.Tick, Sub()
