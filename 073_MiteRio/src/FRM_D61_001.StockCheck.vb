@@ -90,6 +90,7 @@ Partial Public Class FRM_D61_001
                     AndAlso m_ZaikoChecked(J).SUNPOU_2 = ZaikoCalcInfo.SUNPOU_2 _
                     AndAlso m_ZaikoChecked(J).SUNPOU_3 = ZaikoCalcInfo.SUNPOU_3 _
                     AndAlso m_ZaikoChecked(J).SUNPOU_4 = ZaikoCalcInfo.SUNPOU_4 _
+                    AndAlso PI_LotRenban = 0 _
                     Then
                     sts = 0
                     GoTo ExitSub
@@ -99,9 +100,9 @@ Partial Public Class FRM_D61_001
             J = m_ZaikoChecked.Length
             ReDim Preserve m_ZaikoChecked(J)
 
-            ' The key is stored before any stock query runs, so a later call for the same
-            ' warehouse, product and sizes returns 0 at once, even when this call ends with 100 or
-            ' an error.
+            ' The key is stored before any stock query runs, so a later call without a lot number
+            ' for the same warehouse, product and sizes returns 0 at once, even when this call ends
+            ' with 100 or an error.
             With m_ZaikoChecked(J)
                 .SOUKO_CD = ZaikoCalcInfo.Soukoinfo.SOUKO_CD
                 .SOUKO_RM = ZaikoCalcInfo.Soukoinfo.SOUKO_RM

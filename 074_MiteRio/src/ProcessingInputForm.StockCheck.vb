@@ -105,7 +105,8 @@ Partial Public Class ProcessingInputForm
                     m_ZaikoChecked(i).SUNPOU_1 = typZaikoCalcInfo.SUNPOU_1 And _
                     m_ZaikoChecked(i).SUNPOU_2 = typZaikoCalcInfo.SUNPOU_2 And _
                     m_ZaikoChecked(i).SUNPOU_3 = typZaikoCalcInfo.SUNPOU_3 And _
-                    m_ZaikoChecked(i).SUNPOU_4 = typZaikoCalcInfo.SUNPOU_4 Then
+                    m_ZaikoChecked(i).SUNPOU_4 = typZaikoCalcInfo.SUNPOU_4 And _
+                    PI_LotRenban = 0 Then
                     'm_ZaikoChecked() に既存
                     intRtn = 0
                     Return intRtn
