@@ -656,6 +656,7 @@ Partial Public Class FRM_D61_001
                 ' A return of 15 (no data) clears the header without this message box.
                 If rtn <> 15 Then
                     MessageBox.Show(WK_ERR_MSG, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    WK_ERR_MSG = ""
                 End If
             End If
             txtDenNo.Modified = False
