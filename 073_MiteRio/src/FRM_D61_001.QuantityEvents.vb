@@ -190,7 +190,7 @@ Partial Public Class FRM_D61_001
             '重量自動計算
             Call AutoCalc_Jur(m_Kanseihin.JUR_KEI_FL, txtTaniJur.Value, txtSunpou_4.Value, txtInsu.Value, m_Kanseihin.JUR_HSU_FL, sngJur)
             txtJur.Value = sngJur
-            txtJur.Modified = False
+            txtJur.Modified = True   '重量に変更あり
 
             Call txtJur_Validating(Nothing, Nothing)
 
