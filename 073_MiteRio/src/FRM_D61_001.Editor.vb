@@ -375,7 +375,7 @@ Partial Public Class FRM_D61_001
                                 ValueSign = ValueSignControl.Positive
                             End If
 
-                        Case 12, 13, 14, 25, 26
+                        Case 12, 13, 14, 25, 26, 37, 38
 
                             If decVal >= 0 Then
                                 ValueSign = ValueSignControl.Positive
