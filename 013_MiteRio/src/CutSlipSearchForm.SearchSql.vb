@@ -115,8 +115,8 @@ Partial Public Class CutSlipSearchForm
             strTempJYOKEN = oSb.ToString()
 
             oSb.Length = 0
-            If gunyDEN_SEARCH_TOP = 0 Then
-                ' 0 means no TOP restriction
+            If gunyDEN_SEARCH_TOP = 0 OrElse radLogData_Include.Checked = True Then
+                ' 0 means no TOP restriction; with the log, TOP goes only on the outer query
                 oSb.AppendLine("SELECT DISTINCT ")
             Else
                 oSb.AppendLine("SELECT DISTINCT TOP " & gunyDEN_SEARCH_TOP & " ")
@@ -186,7 +186,7 @@ Partial Public Class CutSlipSearchForm
             'LOGDATA
             If radLogData_Include.Checked = True Then
                 oSb.Length = 0
-                If gunyDEN_SEARCH_TOP = 0 Then
+                If gunyDEN_SEARCH_TOP = 0 OrElse radLogData_Include.Checked = True Then
                     ' 0 means no TOP restriction
                     oSb.AppendLine("SELECT DISTINCT ")
                 Else
@@ -335,8 +335,8 @@ Partial Public Class CutSlipSearchForm
                     ' 0 means no TOP restriction
                     oSb.AppendLine("SELECT DISTINCT ")
                 Else
-                    ' Each branch is already capped by its own TOP. This outer TOP caps the
-                    ' combined result, so at most gunyDEN_SEARCH_TOP rows come back in total.
+                    ' The branches carry no TOP. This outer TOP caps the combined, sorted
+                    ' result, so at most gunyDEN_SEARCH_TOP rows come back in total.
                     oSb.AppendLine("SELECT DISTINCT TOP " & gunyDEN_SEARCH_TOP & " ")
                 End If
 

@@ -234,9 +234,9 @@ Partial Public Class SlipSearchForm
             'データ抽出用SQL文の作成（入出荷ヘッダーテーブル）
             '-------------------------------------------------------------------------------
             strBuf.Length = 0
-            ' A limit of 0 means no TOP clause. Otherwise TOP n is applied here and again to the
+            ' A limit of 0 means no TOP clause. Otherwise TOP n is applied here, or only to the
             ' merged result when log data is included, so the final list never exceeds n rows.
-            If gunyDEN_SEARCH_TOP = 0 Then
+            If gunyDEN_SEARCH_TOP = 0 OrElse Me.radLogData_Include.Checked = True Then
                 strBuf.AppendLine(" SELECT DISTINCT ")
             Else
                 strBuf.AppendLine(" SELECT DISTINCT TOP " & gunyDEN_SEARCH_TOP & " ")
@@ -401,7 +401,7 @@ Partial Public Class SlipSearchForm
                 'データ抽出用SQL文の作成（入出荷ヘッダーログテーブル）
                 '-------------------------------------------------------------------------------
                 strBuf.Length = 0
-                If gunyDEN_SEARCH_TOP = 0 Then
+                If gunyDEN_SEARCH_TOP = 0 OrElse Me.radLogData_Include.Checked = True Then
                     strBuf.AppendLine(" SELECT DISTINCT ")
                 Else
                     strBuf.AppendLine(" SELECT DISTINCT TOP " & gunyDEN_SEARCH_TOP & " ")
@@ -706,7 +706,7 @@ Partial Public Class SlipSearchForm
                 strBuf.AppendLine(" NSHA.* ")
                 strBuf.AppendLine("FROM ")
                 strBuf.AppendLine(" (")
-                ' Each half is wrapped in parentheses because each has its own DISTINCT and TOP.
+                ' Each half is wrapped in parentheses because each has its own DISTINCT.
                 strBuf.AppendLine("(" & strMainSql & ")")
                 strBuf.AppendLine(" UNION ALL ")
                 strBuf.AppendLine("(" & strMainLogSql & ")")

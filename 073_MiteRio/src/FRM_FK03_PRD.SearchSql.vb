@@ -301,10 +301,10 @@ Partial Public Class FRM_FK03_PRD
             '-------------------------------------------
             strSQL.Length = 0
             'Select句
-            If gunyDEN_SEARCH_TOP = 0 Then
-                ' A setting of 0 means no row limit. With the log included, TOP is applied inside
-                ' each half and again on the outer query; for example, with 100 each half yields
-                ' up to 100 rows and the result is at most 100.
+            If gunyDEN_SEARCH_TOP = 0 OrElse Me.radLogData_Include.Checked = True Then
+                ' A setting of 0 means no row limit. With the log included, TOP is applied only
+                ' on the outer query, after live and log rows are combined and sorted; for
+                ' example, with 100 the result is at most 100.
                 strSQL.AppendLine("SELECT DISTINCT ")
             Else
                 strSQL.AppendLine("SELECT DISTINCT TOP " & gunyDEN_SEARCH_TOP & " ")
@@ -419,7 +419,7 @@ Partial Public Class FRM_FK03_PRD
 
                 strSQL.Length = 0
                 'Select句
-                If gunyDEN_SEARCH_TOP = 0 Then
+                If gunyDEN_SEARCH_TOP = 0 OrElse Me.radLogData_Include.Checked = True Then
                     strSQL.AppendLine("SELECT DISTINCT ")
                 Else
                     strSQL.AppendLine("SELECT DISTINCT TOP " & gunyDEN_SEARCH_TOP & " ")
@@ -745,8 +745,8 @@ Partial Public Class FRM_FK03_PRD
                 'From句
                 strSQL.AppendLine("FROM ")
                 strSQL.AppendLine(" (")
-                ' Each SELECT is wrapped in parentheses so that its own DISTINCT and TOP stay
-                ' inside that half.
+                ' Each SELECT is wrapped in parentheses so that its own DISTINCT stays inside
+                ' that half.
                 strSQL.AppendLine("(" & strLogHD & ")")
                 ' UNION ALL pairs columns by position, so the live SELECT and the log SELECT must
                 ' list the same number of columns in the same order; a column added to one list
