@@ -577,11 +577,13 @@ Partial Public Class FRM_FK13
 
             '指定された取引条件倉庫毎で、在庫ブレークされなかった場合、在庫情報に０をセット
             Dim dtMainSpdInfo As DataTable = FK13.m_SansyoInfo.dtMainSpdInfo
-            For I As Integer = 0 To dtMainSpdInfo.Rows.Count - 1
+            For I As Integer = 0 To If(dtMainSpdInfo Is Nothing, -1, dtMainSpdInfo.Rows.Count - 1)
 
                 ' A screen row still at CHECK_FL 0 had no database stock row. It is listed with
                 ' figures built only from the screen's own quantities.
                 If CInt(dtMainSpdInfo.Rows(I)("CHECK_FL")) = 0 Then '0はスプレッドにまだ情報が表示されていないもの
+                    If CStr(dtMainSpdInfo.Rows(I)("HIN_CD")).Trim <> FK13.m_Joken.HIN_CD.Trim Then Continue For
+                    If FK13.m_Joken.SOUKO_CD.Trim <> "" AndAlso CStr(dtMainSpdInfo.Rows(I)("SOUKO_CD")).Trim <> FK13.m_Joken.SOUKO_CD.Trim Then Continue For
 
                     ' A zero size in the search condition matches any value. The fourth size is
                     ' compared in the chosen direction. Up keeps rows whose size is at least the
@@ -625,14 +627,14 @@ Partial Public Class FRM_FK13
                                     ' SUM_SIR_JUR 10 and SUM_URI_JUR 4 give 6.
                                     zxknTurikisakiZaiko.JITU_ZAIKO = (CDec(dtMainSpdInfo.Rows(I)("SUM_URI_JUR")) * -1) + CDec(dtMainSpdInfo.Rows(I)("SUM_SIR_JUR"))
                                     zxknTurikisakiZaiko.HTU_ZAN = CDec(dtMainSpdInfo.Rows(I)("SUM_HTU_JUR")) - CDec(dtMainSpdInfo.Rows(I)("SUM_HTU_SIR_JUR"))
-                                    ' Outgoing is stored here as a negative value, orders already
-                                    ' sold minus orders entered. Adding it in the available figure
-                                    ' therefore subtracts the open orders. Example: SUM_JYU_JUR 3
-                                    ' and SUM_JYU_URI_JUR 1 give -2.
-                                    zxknTurikisakiZaiko.JYU_ZAN = (CDec(dtMainSpdInfo.Rows(I)("SUM_JYU_JUR")) * -1) - (CDec(dtMainSpdInfo.Rows(I)("SUM_JYU_URI_JUR")) * -1)
+                                    ' Outgoing is the open orders, orders entered minus orders
+                                    ' already sold, as for database rows. The available figure
+                                    ' subtracts them. Example: SUM_JYU_JUR 3
+                                    ' and SUM_JYU_URI_JUR 1 give 2.
+                                    zxknTurikisakiZaiko.JYU_ZAN = CDec(dtMainSpdInfo.Rows(I)("SUM_JYU_JUR")) - CDec(dtMainSpdInfo.Rows(I)("SUM_JYU_URI_JUR"))
                                     If FK01.gunyYUKOUZAIKO_KBN = FKDef.genmYukoZaikoKbn.Yes Then
                                         ' Example with incoming counted: on-hand 6 + incoming (5 -
-                                        ' 2) + outgoing -2 = 7. Without incoming: 6 - 2 = 4.
+                                        ' 2) - outgoing 2 = 7. Without incoming: 6 - 2 = 4.
                                         zxknTurikisakiZaiko.YUKO_ZAIKO = (CDec(dtMainSpdInfo.Rows(I)("SUM_URI_JUR")) * -1) + CDec(dtMainSpdInfo.Rows(I)("SUM_SIR_JUR")) + (CDec(dtMainSpdInfo.Rows(I)("SUM_HTU_JUR")) - CDec(dtMainSpdInfo.Rows(I)("SUM_HTU_SIR_JUR"))) + ((CDec(dtMainSpdInfo.Rows(I)("SUM_JYU_JUR")) * -1) - (CDec(dtMainSpdInfo.Rows(I)("SUM_JYU_URI_JUR")) * -1))
                                     Else
                                         zxknTurikisakiZaiko.YUKO_ZAIKO = (CDec(dtMainSpdInfo.Rows(I)("SUM_URI_JUR")) * -1) + CDec(dtMainSpdInfo.Rows(I)("SUM_SIR_JUR")) + ((CDec(dtMainSpdInfo.Rows(I)("SUM_JYU_JUR")) * -1) - (CDec(dtMainSpdInfo.Rows(I)("SUM_JYU_URI_JUR")) * -1))
@@ -643,7 +645,7 @@ Partial Public Class FRM_FK13
                                 Else
                                     zxknTurikisakiZaiko.JITU_ZAIKO = (CDec(dtMainSpdInfo.Rows(I)("SUM_URI_INSU")) * -1) + CDec(dtMainSpdInfo.Rows(I)("SUM_SIR_INSU"))
                                     zxknTurikisakiZaiko.HTU_ZAN = CDec(dtMainSpdInfo.Rows(I)("SUM_HTU_INSU")) - CDec(dtMainSpdInfo.Rows(I)("SUM_HTU_SIR_INSU"))
-                                    zxknTurikisakiZaiko.JYU_ZAN = (CDec(dtMainSpdInfo.Rows(I)("SUM_JYU_INSU")) * -1) - (CDec(dtMainSpdInfo.Rows(I)("SUM_JYU_URI_INSU")) * -1)
+                                    zxknTurikisakiZaiko.JYU_ZAN = CDec(dtMainSpdInfo.Rows(I)("SUM_JYU_INSU")) - CDec(dtMainSpdInfo.Rows(I)("SUM_JYU_URI_INSU"))
                                     If FK01.gunyYUKOUZAIKO_KBN = FKDef.genmYukoZaikoKbn.Yes Then
                                         zxknTurikisakiZaiko.YUKO_ZAIKO = (CDec(dtMainSpdInfo.Rows(I)("SUM_URI_INSU")) * -1) + CDec(dtMainSpdInfo.Rows(I)("SUM_SIR_INSU")) + (CDec(dtMainSpdInfo.Rows(I)("SUM_HTU_INSU")) - CDec(dtMainSpdInfo.Rows(I)("SUM_HTU_SIR_INSU"))) + ((CDec(dtMainSpdInfo.Rows(I)("SUM_JYU_INSU")) * -1) - (CDec(dtMainSpdInfo.Rows(I)("SUM_JYU_URI_INSU")) * -1))
                                     Else
