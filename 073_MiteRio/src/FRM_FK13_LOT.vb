@@ -405,7 +405,7 @@ Public Class FRM_FK13_LOT
         Me.Close()
     End Sub
 
-    Private Function SpdDataSetting(PI_List As List(Of FK13Lot.gtypFK13LotMeisai), PO_ErrMsg As String) As Integer
+    Private Function SpdDataSetting(PI_List As List(Of FK13Lot.gtypFK13LotMeisai), ByRef PO_ErrMsg As String) As Integer
 
         Const FUNCTION_NAME As String = "SpdDataSetting"
 
@@ -648,9 +648,6 @@ Public Class FRM_FK13_LOT
 
             FK13Lot.m_Joken.Initialize()
 
-            m_LotLst = New List(Of FK13Lot.gtypFK13LotMeisai)
-            m_LotLst.Clear()
-
             With FK13Lot.m_Joken
                 .LOT_NO_Aimai = Me.txtLotNo_Aimai.Text
                 .HIN_CD = txtHinCd.Text
@@ -866,9 +863,14 @@ Public Class FRM_FK13_LOT
             SortedLst = (From SortLst In DataLst
                         Order By SortLst.SUNPOU_1, SortLst.SUNPOU_2, SortLst.SUNPOU_3, SortLst.SUNPOU_4, SortLst.LOT_RENBAN).ToList
 
+            m_LotLst = New List(Of FK13Lot.gtypFK13LotMeisai)
+            m_LotLst.Clear()
+
             '新規追加
             For Each Lot As FK13Lot.gtypFK13LotMeisai In SortedLst
-                m_LotLst.Add(Lot)
+                If Lot.LOT_RENBAN <> 0 Then
+                    m_LotLst.Add(Lot)
+                End If
             Next
 
             SpdDataSetting(m_LotLst, strErrmsg)
