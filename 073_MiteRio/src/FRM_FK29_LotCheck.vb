@@ -457,6 +457,7 @@ ExitSub:
                     '起動失敗時
                     Exit Sub
                 End If
+                prcUriAst.Dispose()
 
                 '起動データを読込む(取得できるまでループ)
                 Dim iCount As Integer = 0
@@ -529,6 +530,7 @@ ExitSub:
                     '起動失敗時
                     Exit Sub
                 End If
+                prcUriAst.Dispose()
 
                 '起動データを読込む(取得できるまでループ)
                 Dim iCount As Integer = 0
@@ -597,6 +599,7 @@ ExitSub:
                     '起動失敗時
                     Exit Sub
                 End If
+                prcUriAst.Dispose()
 
                 '起動データを読込む(取得できるまでループ)
                 Dim iCount As Integer = 0
@@ -664,6 +667,7 @@ ExitSub:
                     '起動失敗時
                     Exit Sub
                 End If
+                prcUriAst.Dispose()
 
                 '起動データを読込む(取得できるまでループ)
                 Dim iCount As Integer = 0
@@ -731,6 +735,7 @@ ExitSub:
                     '起動失敗時
                     Exit Sub
                 End If
+                prcUriAst.Dispose()
 
                 '起動データを読込む(取得できるまでループ)
                 Dim iCount As Integer = 0
@@ -800,6 +805,7 @@ ExitSub:
                     '起動失敗時
                     Exit Sub
                 End If
+                prcUriAst.Dispose()
 
                 '起動データを読込む(取得できるまでループ)
                 Dim iCount As Integer = 0
@@ -997,6 +1003,7 @@ ExitSub:
             PO_ErrMsg = ex.Message & vbNewLine & vbNewLine _
                         & objThisMthd.GetMethod.ReflectedType.ToString & vbNewLine _
                         & objThisMthd.GetMethod.Name
+            MessageBox.Show(PO_ErrMsg, "生産入力", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 
         End Try
 
@@ -1118,6 +1125,7 @@ ExitSub:
             If PO_ErrMsg <> "" Then
                 '' 表示を行う
                 MessageBox.Show(PO_ErrMsg, "生産入力", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                PO_ErrMsg = ""
             End If
         End Try
 
