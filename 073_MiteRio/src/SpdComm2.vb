@@ -570,6 +570,7 @@ Public Module SpdComm2
                                         Exit For
                                     End If
                                 Next
+                                If FldFrom <> C_UNDEF Then Exit For
                             Next
                         End If
                     End If
@@ -593,7 +594,7 @@ Public Module SpdComm2
                     End If
 
                     '③データ入力不能だった場合は次の明細へ
-                    For Dan = TargetFirstRow + PI_SpdInfo.DanSuu To PI_Sheet.RowCount - PI_SpdInfo.DanSuu
+                    For Dan = TargetFirstRow + PI_SpdInfo.DanSuu To PI_Sheet.RowCount - PI_SpdInfo.DanSuu Step PI_SpdInfo.DanSuu
                         ' Because CheckSpdInfo requires .Dan + .RowSpan - 1 < DanSuu, the bound
                         ' RowCount - DanSuu keeps Dan + .Dan inside the sheet. If no record below
                         ' has a qualifying field, the cursor does not move, and there is no wrap
