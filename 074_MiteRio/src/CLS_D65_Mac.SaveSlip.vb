@@ -572,6 +572,7 @@ Partial Public Class CLS_D65_Mac
                         End If
 
                 End Select
+                PI_HdStruct.DetailLines(i) = BdData
             Next
 
             If PI_HdStruct.KAKOU_FL = FKDef.genmMacFl.Jisseki Then
