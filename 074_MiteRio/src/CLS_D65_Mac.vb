@@ -529,7 +529,7 @@ Partial Public Class CLS_D65_Mac
             strsql.AppendLine(" LEFT JOIN D07_JYU_BD AS JB ON ")
             strsql.AppendLine(" D67.JDATA_NO = JB.JDATA_NO AND ")
             strsql.AppendLine(" D67.JMEI_SEQ = JB.JMEI_SEQ AND ")
-            strsql.AppendLine(" D67.KAISYA_CD = '" & gstrKaiCd & "' ")
+            strsql.AppendLine(" JB.KAISYA_CD = '" & gstrKaiCd & "' ")
 
         End If
 
