@@ -61,6 +61,15 @@ Public Class FRM_D65_002
     ' btnOk_Click　ＯＫボタンクリック時処理
     '------------------------------------------------------------------------------------------------------
     Private Sub btnOk_Click(sender As Object, e As EventArgs) Handles btnOk.Click
+        '国内フォントはShift-JISの２バイト
+        If System.Text.Encoding.GetEncoding(932).GetByteCount(txtHd_Bikou.Text) > 600 Then
+            ' Reached when the notes exceed 600 bytes in code page 932 (Shift-JIS). Full-width
+            ' characters count 2 bytes and half-width 1, so 300 full-width characters pass and 301
+            ' (602 bytes) do not. Leaving before DialogResult is set keeps the dialog open.
+            MessageBox.Show("備考の文字数がオーバーしています。", "加工入力", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Exit Sub
+        End If
+
         g_SyosaiKoumoku.KakouSyosai_Remarks_1 = txtRemarks_1.Text
         g_SyosaiKoumoku.KakouSyosai_Remarks_2 = txtRemarks_2.Text
         g_SyosaiKoumoku.KakouSyosai_Remarks_3 = txtRemarks_3.Text
@@ -74,16 +83,6 @@ Public Class FRM_D65_002
         g_SyosaiKoumoku.KakouSyosai_Remarks_11 = txtRemarks_11.Text
         g_SyosaiKoumoku.KakouSyosai_Remarks_12 = txtRemarks_12.Text
         g_SyosaiKoumoku.KakouSyosai_Hd_Bikou = txtHd_Bikou.Text
-
-
-        '国内フォントはShift-JISの２バイト
-        If System.Text.Encoding.GetEncoding(932).GetByteCount(g_SyosaiKoumoku.KakouSyosai_Hd_Bikou) > 600 Then
-            ' Reached when the notes exceed 600 bytes in code page 932 (Shift-JIS). Full-width
-            ' characters count 2 bytes and half-width 1, so 300 full-width characters pass and 301
-            ' (602 bytes) do not. Leaving before DialogResult is set keeps the dialog open.
-            MessageBox.Show("備考の文字数がオーバーしています。", "加工入力", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-            Exit Sub
-        End If
 
         ' DialogResult must be set before Close so the caller's ShowDialog returns OK.
         Me.DialogResult = DialogResult.OK
