@@ -435,7 +435,7 @@ Partial Public Class ProcessingInputForm
                         With txtEditorNum
                             .orgMinValue = 0
                             .orgMaxValue = 9999.999D
-                            .SetInputFields(1, 3, "")
+                            .SetInputFields(4, 3, "")
                             .SetDisplayFields(3, ",")
                             .SideButtons(0).Visible = ButtonVisibility.NotShown
                             .ReadOnly = False
