@@ -155,7 +155,7 @@ Partial Public Class ProcessingInputForm
 
                 '期末材料ｷｬｯｼｭ使用
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(47).Dan, .Fld(47).Retu, 0)           '期首金額
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(44).Dan, .Fld(44).Retu, 0)           '期首平均単価
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(45).Dan, .Fld(45).Retu, 0)           '期首平均単価
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(46).Dan, .Fld(46).Retu, 0)           '現在重量
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(48).Dan, .Fld(48).Retu, 0)           '現在数量
 
