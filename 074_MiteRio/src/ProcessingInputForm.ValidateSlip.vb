@@ -218,6 +218,9 @@ Partial Public Class ProcessingInputForm
             End If
 
 
+            ' Material rows have no grid cell, so their cost is always sign-checked.
+            bCellEditableCost = True
+
             ' Rows are checked in order, and the first failure stops validation. Only indices 0 to
             ' 4 map to a control, so for any other index the focus target keeps its previous
             ' value.
