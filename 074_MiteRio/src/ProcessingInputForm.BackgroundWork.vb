@@ -420,6 +420,7 @@ Partial Public Class ProcessingInputForm
             m_BgKick.IsKickOk = True
             '終了するのを待つ
             myProcess.WaitForExit()
+            myProcess.Dispose()
             m_BgKick.IsKickOk = False
             m_BgKick.IsEntryOk = False
         Catch ex As Exception
@@ -665,6 +666,8 @@ Partial Public Class ProcessingInputForm
         Catch ex As Exception
             Dim st As New StackTrace()
             Dim sf As StackFrame = st.GetFrame(0)
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod.ReflectedType.ToString _
+                                 & vbCrLf & sf.GetMethod.Name
         Finally
             Try
                 ' The DataSet is disposed on every path.
