@@ -413,7 +413,9 @@ Tag_txtZai_HinCd_Validating:
                                 Exit Sub
                             Else
                                 m_MeisaiInput_LotNo.Initialize()
+                                _currentStockLine = m_ZaiInfoLst(CInt(tmpSrc.Tag))
                                 Zai_Input_On_HinCd_Clear(CInt(tmpSrc.Tag))
+                                m_ZaiInfoLst(CInt(tmpSrc.Tag)) = _currentStockLine
                             End If
 
                             _currentStockLine = m_ZaiInfoLst(CInt(tmpSrc.Tag))
