@@ -53,9 +53,13 @@ Partial Public Class ProcessingInputForm
                                     m_MeisaiInput_LotNo.Initialize()
                                     ctl.Modified = False
                                     ctl.Text = ""
-                                    ' This exit skips the write-back below, so the row in
-                                    ' m_ZaiInfoLst keeps its earlier LOT_NO and LOT_RENBAN while
-                                    ' the field is now blank. The Finally block still runs.
+                                    _currentStockLine = m_ZaiInfoLst.Item(ctl.Tag)
+                                    _currentStockLine.LOT_NO = ctl.Text
+                                    _currentStockLine.LOT_RENBAN = m_MeisaiInput_LotNo.LOT_RENBAN
+                                    m_ZaiInfoLst.Item(ctl.Tag) = _currentStockLine
+                                    ' This exit skips the processing below. The row in
+                                    ' m_ZaiInfoLst is cleared first to match the blank field.
+                                    ' The Finally block still runs.
                                     Exit Sub
                                 End If
                             Else
