@@ -381,13 +381,14 @@ Partial Public Class ProcessingInputForm
                             If intRtn = 0 Then Call Zai_Input_On_HinCd(PI_ZaiLstIndex, FK02.gusrFK02_Hin)
 
                             .LOT_NO = m_MeisaiInput_LotNo.LOT_NO
+                            .SOUKO_CD = m_MeisaiInput_LotNo.SOUKO_CD
+                            .SOUKO_RM = m_MeisaiInput_LotNo.SOUKO_RM
                             .SUNPOU_1 = m_MeisaiInput_LotNo.SUNPOU_1
                             .SUNPOU_2 = m_MeisaiInput_LotNo.SUNPOU_2
                             .SUNPOU_4 = m_MeisaiInput_LotNo.SUNPOU_4
-                            Call Zai_Input_On_Sunpou(PI_ZaiLstIndex)
 
                             ' Zai_Input_On_Sunpou blanks LOT_NO and LOT_RENBAN for lot-managed
-                            ' items, so the chosen lot is set again after it.
+                            ' items, so it is not called here; the unit weight is recomputed below.
                             .LOT_NO = m_MeisaiInput_LotNo.LOT_NO
                             .LOT_RENBAN = m_MeisaiInput_LotNo.LOT_RENBAN
 
@@ -397,11 +398,13 @@ Partial Public Class ProcessingInputForm
                             Call Zai_Input_On_TaniJur(PI_ZaiLstIndex)
 
                             If .G_TANKA_KBN = "K" Then
-                                _currentStockLine.JUR_GENTANKA = m_MeisaiInput_LotNo.LOT_JUR_GENTANKA
+                                _currentStockLine.GENTANKA = m_MeisaiInput_LotNo.LOT_JUR_GENTANKA
                             Else
-                                _currentStockLine.SUR_GENTANKA = m_MeisaiInput_LotNo.LOT_SUR_GENTANKA
+                                _currentStockLine.GENTANKA = m_MeisaiInput_LotNo.LOT_SUR_GENTANKA
 
                             End If
+                            _currentStockLine.SUR_GENTANKA = m_MeisaiInput_LotNo.LOT_SUR_GENTANKA
+                            _currentStockLine.JUR_GENTANKA = m_MeisaiInput_LotNo.LOT_JUR_GENTANKA
                             Call Zai_Input_On_Gentanka(PI_ZaiLstIndex)
                         End If
                     Else
