@@ -327,6 +327,12 @@ Partial Public Class ProcessingInputForm
 
                             '--------------------------------------------------------------------
                             '今回工程の単価算出
+                            strTANKA_KBN = ""
+                            GTANKA_INS = 0
+                            Gtanka_Jur = 0
+                            Gtanka = 0
+                            GENKA = 0
+                            genmLotTan = 0
                             For ii As Integer = 0 To m_ZaiInfoLst.Count - 1 Step 1
                                 ' When several materials share the group, the last one in the list
                                 ' supplies the values.
