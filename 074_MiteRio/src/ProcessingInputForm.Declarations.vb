@@ -177,6 +177,7 @@ Partial Public Class ProcessingInputForm
                 If iRet <> 15 Then
                     MessageBox.Show(strErrMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 End If
+                strErrMsg = ""
             End If
             '伝票Noの値が変わることがあるので取得したものに揃える
             txtDenNo.Modified = False
