@@ -239,6 +239,11 @@ ENTER_PROCESS:
 
                             With wList.Item(index)
                                 txtDenNo.Text = .DEN_NO
+                                If FK01.gkinoSIR_USE_JYUNO Then
+                                    '受入番号
+                                    OrderNoTextBox.Text = .JYU_NO
+                                    OrderNoTextBox.Modified = False
+                                End If
 
                                 txtSirskCd.Text = .SIRSK_CD
                                 txtSirskCd.Modified = False
