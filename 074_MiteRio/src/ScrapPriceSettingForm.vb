@@ -9,7 +9,7 @@ Public Class ScrapPriceSettingForm
     ''' <summary>
     ''' Holds the price as text until Load converts it to Decimal.
     ''' </summary>
-    Private m_ScrapTanka As String = ""
+    Private m_ScrapTanka As String = "0"
 
     Public Sub New()
 
@@ -44,7 +44,9 @@ Public Class ScrapPriceSettingForm
 
             ' Only the first row is read, so the key and company code are expected to pick out one
             ' setting.
-            m_ScrapTanka = CType(ds.Tables(0).Rows(0).Item("UNYO_VAL"), String)
+            If ds.Tables(0).Rows.Count > 0 AndAlso Not IsDBNull(ds.Tables(0).Rows(0).Item("UNYO_VAL")) Then
+                m_ScrapTanka = CType(ds.Tables(0).Rows(0).Item("UNYO_VAL"), String)
+            End If
 
             ' A blank or non-numeric stored value falls back to 0, so the Decimal conversion in
             ' Load gets a numeric string.
@@ -102,12 +104,12 @@ Public Class ScrapPriceSettingForm
 
             Dim intCnt As Integer = 0
             ' The value is saved as the text of the Decimal. UPDATE only changes an existing row
-            ' and never inserts one. Any nonzero return counts as failure.
+            ' and never inserts one. Any nonzero return, or no row updated, counts as failure.
             If gcnnMain.RunSql( _
                   "UPDATE C15_UNYO SET " _
                    & "UNYO_VAL ='" & CType(txtScrapGentanka.Value, String) & "'" _
                    & " WHERE UNYO_KEY='" & "SCRAP_JUR_GENTANKA" & "' AND KAISYA_CD ='" & Replace(gstrKaiCd, "'", "''") & "'" _
-                  , intCnt) <> 0 Then
+                  , intCnt) <> 0 OrElse intCnt = 0 Then
                 strErrMsg = "ｽｸﾗｯﾌﾟ単位の初期値更新に失敗しました"
                 Exit Sub
             End If
