@@ -13,7 +13,7 @@ Partial Public Class FRM_DL18_001
         Try
 
             ' Each selection block adds its rows in selection order, and a row covered by two
-            ' blocks is imported twice. Sheet row indexes are used directly as row indexes of
+            ' blocks is imported only once. Sheet row indexes are used directly as row indexes of
             ' gdtFK26_Seqsk, so the sheet and the table must list rows in the same order.
             Dim arr() As CellRange = spdBody_Sheet1.GetSelections()
             If arr.Length = 0 Then
@@ -43,11 +43,15 @@ Partial Public Class FRM_DL18_001
             ' Clone copies only the columns, so m_dtPrintOn starts empty and holds only the
             ' selected rows.
             m_dtPrintOn = gdtFK26_Seqsk.Clone
+            Dim lstImported As New List(Of Integer)
             For i = 0 To arr.Length - 1
                 '選択された行の分だけm_dtPrintOnに格納する
                 For ii = 0 To arr(i).RowCount - 1
                     Dim selrow As Integer = arr(i).Row + ii
-                    m_dtPrintOn.ImportRow(gdtFK26_Seqsk.Rows(selrow))
+                    If Not lstImported.Contains(selrow) Then
+                        lstImported.Add(selrow)
+                        m_dtPrintOn.ImportRow(gdtFK26_Seqsk.Rows(selrow))
+                    End If
                 Next
             Next
             ' Sumi is added only to the copy, after the rows are imported, and starts as DBNull
@@ -130,11 +134,15 @@ Partial Public Class FRM_DL18_001
             End If
 
             m_dtPrintOn = gdtFK26_Seqsk.Clone
+            Dim lstImported As New List(Of Integer)
             For i = 0 To arr.Length - 1
                 '選択された行の分だけm_dtPrintOnに格納する
                 For ii = 0 To arr(i).RowCount - 1
                     Dim selrow As Integer = arr(i).Row + ii
-                    m_dtPrintOn.ImportRow(gdtFK26_Seqsk.Rows(selrow))
+                    If Not lstImported.Contains(selrow) Then
+                        lstImported.Add(selrow)
+                        m_dtPrintOn.ImportRow(gdtFK26_Seqsk.Rows(selrow))
+                    End If
                 Next
             Next
 
@@ -195,11 +203,15 @@ Partial Public Class FRM_DL18_001
             End If
 
             m_dtPrintOn = gdtFK26_Seqsk.Clone
+            Dim lstImported As New List(Of Integer)
             For i = 0 To arr.Length - 1
                 '選択された行の分だけm_dtPrintOnに格納する
                 For ii = 0 To arr(i).RowCount - 1
                     Dim selrow As Integer = arr(i).Row + ii
-                    m_dtPrintOn.ImportRow(gdtFK26_Seqsk.Rows(selrow))
+                    If Not lstImported.Contains(selrow) Then
+                        lstImported.Add(selrow)
+                        m_dtPrintOn.ImportRow(gdtFK26_Seqsk.Rows(selrow))
+                    End If
                 Next
             Next
             m_dtPrintOn.Columns.Add("Sumi", Type.GetType("System.Int32"))
@@ -325,11 +337,15 @@ Partial Public Class FRM_DL18_001
             Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "PDFPath", fbd.SelectedPath)
 
             m_dtPrintOn = gdtFK26_Seqsk.Clone
+            Dim lstImported As New List(Of Integer)
             For i = 0 To arr.Length - 1
                 '選択された行の分だけm_dtPrintOnに格納する
                 For ii = 0 To arr(i).RowCount - 1
                     Dim selrow As Integer = arr(i).Row + ii
-                    m_dtPrintOn.ImportRow(gdtFK26_Seqsk.Rows(selrow))
+                    If Not lstImported.Contains(selrow) Then
+                        lstImported.Add(selrow)
+                        m_dtPrintOn.ImportRow(gdtFK26_Seqsk.Rows(selrow))
+                    End If
                 Next
             Next
             m_dtPrintOn.Columns.Add("Sumi", Type.GetType("System.Int32"))

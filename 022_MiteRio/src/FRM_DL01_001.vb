@@ -1019,12 +1019,16 @@ m_8:
             m_dtPrintOn = m_dtDenpyo.Clone
             ' Sheet row i is m_dtDenpyo row i because ShowData writes rows in table order.
             ' Anything that reorders the sheet would make these indexes pick other quotations.
-            ' Overlapping selections import the same row more than once.
+            ' Overlapping selections import the same row only once.
+            Dim lstImported As New List(Of Integer)
             For ii As Integer = 0 To sel.Length - 1
                 For jj As Integer = 0 To sel(ii).RowCount - 1
                     Dim iTarRow As Integer
                     iTarRow = sel(ii).Row + jj
-                    m_dtPrintOn.ImportRow(m_dtDenpyo.Rows(iTarRow))
+                    If Not lstImported.Contains(iTarRow) Then
+                        lstImported.Add(iTarRow)
+                        m_dtPrintOn.ImportRow(m_dtDenpyo.Rows(iTarRow))
+                    End If
                 Next
             Next
 
@@ -1135,15 +1139,19 @@ m_8:
             End If
 
             'm_dtDenpyo ＜ 既に取得している伝票DataTableから指定された伝票分だけ抜き出す
-            '同じ伝票行を複数回選択された場合には複数行取り込まれてしまう。
+            '同じ伝票行を複数回選択された場合でも１行だけ取り込む。
             m_dtPrintOn = m_dtDenpyo.Clone
             ' Same mapping as in SubF7Syori: the sheet row index is used directly as the
             ' m_dtDenpyo row index.
+            Dim lstImported As New List(Of Integer)
             For ii As Integer = 0 To sel.Length - 1
                 For jj As Integer = 0 To sel(ii).RowCount - 1
                     Dim iTarRow As Integer
                     iTarRow = sel(ii).Row + jj
-                    m_dtPrintOn.ImportRow(m_dtDenpyo.Rows(iTarRow))
+                    If Not lstImported.Contains(iTarRow) Then
+                        lstImported.Add(iTarRow)
+                        m_dtPrintOn.ImportRow(m_dtDenpyo.Rows(iTarRow))
+                    End If
                 Next
             Next
 

@@ -851,7 +851,8 @@ Public Class FRM_DL62_001
             MDL_DL62_Main.m_dtPrintOn = MDL_DL62_Main.m_dtDenpyo.Clone
 
             ' In ExtendedSelect mode a selection can be several ranges. Each range is imported row
-            ' by row, so a row covered by two ranges is imported, and printed, twice.
+            ' by row; a row covered by two ranges is imported, and printed, only once.
+            Dim lstImported As New List(Of Integer)
             For intSelCnt As Integer = 0 To rngTbl.Length - 1
                 Dim rngWk As CellRange = rngTbl(intSelCnt)
                 For intRwCnt As Integer = 0 To rngWk.RowCount - 1
@@ -859,7 +860,10 @@ Public Class FRM_DL62_001
                     ' only holds because ShowData writes table row N to sheet row N. Sorting or
                     ' filtering the sheet would print the wrong slips.
                     Dim intRtRow As Integer = rngWk.Row + intRwCnt
-                    MDL_DL62_Main.m_dtPrintOn.ImportRow(MDL_DL62_Main.m_dtDenpyo.Rows(intRtRow))
+                    If Not lstImported.Contains(intRtRow) Then
+                        lstImported.Add(intRtRow)
+                        MDL_DL62_Main.m_dtPrintOn.ImportRow(MDL_DL62_Main.m_dtDenpyo.Rows(intRtRow))
+                    End If
                 Next
             Next
 

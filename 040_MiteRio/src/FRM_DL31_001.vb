@@ -769,14 +769,18 @@ Public Class FRM_DL31_001
             m_dtPrintOn = m_dtDenpyo.Clone()
             ' Each selection range contributes its rows in turn, so labels print in the order the
             ' ranges were selected, not in grid order. A row covered by two overlapping ranges is
-            ' imported once per range. Only Row and RowCount of a range are read, so its columns
+            ' imported only once. Only Row and RowCount of a range are read, so its columns
             ' do not matter.
+            Dim lstImported As New List(Of Integer)
             For i As Integer = 0 To selections.Length - 1
                 For j As Integer = 0 To selections(i).RowCount - 1
                     ' This relies on grid row N showing m_dtDenpyo row N, which holds because
                     ' ShowData fills the grid in table order.
                     Dim row As Integer = selections(i).Row + j
-                    m_dtPrintOn.ImportRow(m_dtDenpyo.Rows(row))
+                    If Not lstImported.Contains(row) Then
+                        lstImported.Add(row)
+                        m_dtPrintOn.ImportRow(m_dtDenpyo.Rows(row))
+                    End If
                 Next
             Next
 

@@ -856,12 +856,16 @@ Public Class ProcessOrderForm
 
             ' Sheet row numbers index m_dtDenpyo by position. This works because ShowData writes
             ' sheet row i from Rows(i), so reordering or inserting sheet rows would break the
-            ' mapping. A row covered by two selection ranges is imported twice and printed twice.
+            ' mapping. A row covered by two selection ranges is imported and printed only once.
+            Dim lstImported As New List(Of Integer)
             For i As Integer = 0 To selections.Length - 1
 
                 For iSel As Integer = 0 To selections(i).RowCount - 1
                     Dim row As Integer = selections(i).Row + iSel
-                    m_dtPrintOn.ImportRow(m_dtDenpyo.Rows(row))
+                    If Not lstImported.Contains(row) Then
+                        lstImported.Add(row)
+                        m_dtPrintOn.ImportRow(m_dtDenpyo.Rows(row))
+                    End If
                 Next
             Next
 

@@ -884,11 +884,15 @@ Public Class FRM_DL03_001
             m_dtPrintOn = m_dtDenpyo.Clone    'スキーマのみコピー
             ' Each selection is a block of rows. Sheet row r is read from m_dtDenpyo row r, which
             ' holds only while ShowData keeps filling the sheet row for row from the table. A row
-            ' inside two overlapping blocks is imported twice and gets two labels.
+            ' inside two overlapping blocks is imported only once and gets one label.
+            Dim lstImported As New List(Of Integer)
             For i As Integer = 0 To objSelects.Length - 1
                 For j As Integer = 0 To objSelects(i).RowCount - 1
                     Dim r As Integer = objSelects(i).Row + j
-                    m_dtPrintOn.ImportRow(m_dtDenpyo.Rows(r))
+                    If Not lstImported.Contains(r) Then
+                        lstImported.Add(r)
+                        m_dtPrintOn.ImportRow(m_dtDenpyo.Rows(r))
+                    End If
                 Next
             Next
             PrintData(strErrMsg)

@@ -1045,6 +1045,7 @@ Public Class FRM_DL61_001
 
             '選択された行を新テーブルに登録する
             m_dtPrintOn = m_dtDenpyo.Clone
+            Dim lstImported As New List(Of Integer)
             intRange = cellRange.Length - 1
             For intRowIdx = 0 To intRange
                 With cellRange(intRowIdx)
@@ -1053,7 +1054,10 @@ Public Class FRM_DL61_001
                         ' The spread row number is used directly as the m_dtDenpyo index. This
                         ' holds because ShowData writes spread row n from m_dtDenpyo.Rows(n).
                         lngDtIndex = .Row + intCellIdx
-                        m_dtPrintOn.ImportRow(m_dtDenpyo.Rows(lngDtIndex))          '選択された行の生産データを取得する
+                        If Not lstImported.Contains(lngDtIndex) Then
+                            lstImported.Add(lngDtIndex)
+                            m_dtPrintOn.ImportRow(m_dtDenpyo.Rows(lngDtIndex))          '選択された行の生産データを取得する
+                        End If
 
                     Next
                 End With

@@ -897,14 +897,18 @@ ExitPoint:
             Dim rowLoop As Integer
             Dim iRow As Integer
             Dim selectionIndex As Integer
+            Dim lstImported As New List(Of Integer)
 
             ' Selected ranges are copied into m_dtPrintOn row by row, and Clone supplies the
-            ' columns with no rows. A row covered by two ranges is imported twice.
+            ' columns with no rows. A row covered by two ranges is imported only once.
             For rowLoop = 0 To rangeSelect.Length - 1
 
                 For iRow = 0 To rangeSelect(rowLoop).RowCount - 1
                     selectionIndex = rangeSelect(rowLoop).Row + iRow
-                    m_dtPrintOn.ImportRow(m_dtDenpyo.Rows(selectionIndex))
+                    If Not lstImported.Contains(selectionIndex) Then
+                        lstImported.Add(selectionIndex)
+                        m_dtPrintOn.ImportRow(m_dtDenpyo.Rows(selectionIndex))
+                    End If
                 Next
 
             Next
@@ -1297,10 +1301,10 @@ ExitPoint:
                                 Case m_nowDocNm = C_XLS_SHEET_NM_SYUKKO _
                                     AndAlso (CType(datarowMeisai.Item("DENKU_CD"), String) = "412" Or CType(datarowMeisai.Item("DENKU_CD"), String) = "422")       'i410 方向性シール
                                 Case Else
-                                    ' The offset only advances from the second detail row of the
-                                    ' slip onward. The first row writes at offset 0 of the page
-                                    ' that MakeNewPage just opened.
-                                    If intLoopMeisai > 0 Then
+                                    ' The offset only advances from the second printed line of
+                                    ' the slip onward. The first printed line writes at offset 0
+                                    ' of the page that MakeNewPage just opened.
+                                    If intTargetCnt > 1 Then
                                         ' Page break rule. intTargetCnt is the 1-based number of
                                         ' the slot about to be filled. With 12 slots per page, a
                                         ' new page opens when it reaches 13, 25 and so on. On the
@@ -1624,7 +1628,7 @@ ExitPoint:
                                 intPageCnt = intPageCnt + 1
                                 Call MakeNewPage(intPageCnt, arrDrMeisai(0))
 
-                                intLineCnt = 0
+                                intLineCnt = -3
                             Else
                                 intLineCnt = intLineCnt + 3
                                 intTargetCnt = intTargetCnt + 1

@@ -71,16 +71,20 @@ Partial Public Class DeliveryDocumentForm
 
             ' Clone copies only the schema, and ImportRow adds the selected rows. Selection
             ' indexes go straight into m_dtDenpyo, so the sheet's row order must match the table.
-            ' A selection with Row=3 and RowCount=2 imports rows 3 and 4. Overlapping selections
-            ' import a row twice.
+            ' A selection with Row=3 and RowCount=2 imports rows 3 and 4. A row covered by two
+            ' selections is imported only once.
             m_dtPrintOn = m_dtDenpyo.Clone()
 
+            Dim lstImported As New List(Of Integer)
             For intRowGroup As Integer = 0 To sels.Length - 1
                 ' 選択した行数のループ
                 For intRowPtr As Integer = 0 To sels(intRowGroup).RowCount - 1
 
                     Dim intSelectedRow As Integer = sels(intRowGroup).Row + intRowPtr
-                    m_dtPrintOn.ImportRow(m_dtDenpyo.Rows(intSelectedRow))
+                    If Not lstImported.Contains(intSelectedRow) Then
+                        lstImported.Add(intSelectedRow)
+                        m_dtPrintOn.ImportRow(m_dtDenpyo.Rows(intSelectedRow))
+                    End If
                 Next
             Next
 
@@ -163,12 +167,16 @@ Partial Public Class DeliveryDocumentForm
 
             m_dtPrintOn = m_dtDenpyo.Clone()
 
+            Dim lstImported As New List(Of Integer)
             For intRowGroup As Integer = 0 To sels.Length - 1
                 ' 選択した行数のループ
                 For intRowPtr As Integer = 0 To sels(intRowGroup).RowCount - 1
 
                     Dim intSelectedRow As Integer = sels(intRowGroup).Row + intRowPtr
-                    m_dtPrintOn.ImportRow(m_dtDenpyo.Rows(intSelectedRow))
+                    If Not lstImported.Contains(intSelectedRow) Then
+                        lstImported.Add(intSelectedRow)
+                        m_dtPrintOn.ImportRow(m_dtDenpyo.Rows(intSelectedRow))
+                    End If
                 Next
             Next
 
@@ -251,12 +259,16 @@ Partial Public Class DeliveryDocumentForm
 
             m_dtPrintOn = m_dtDenpyo.Clone()
 
+            Dim lstImported As New List(Of Integer)
             For intRowGroup As Integer = 0 To sels.Length - 1
                 ' 選択した行数のループ
                 For intRowPtr As Integer = 0 To sels(intRowGroup).RowCount - 1
 
                     Dim intSelectedRow As Integer = sels(intRowGroup).Row + intRowPtr
-                    m_dtPrintOn.ImportRow(m_dtDenpyo.Rows(intSelectedRow))
+                    If Not lstImported.Contains(intSelectedRow) Then
+                        lstImported.Add(intSelectedRow)
+                        m_dtPrintOn.ImportRow(m_dtDenpyo.Rows(intSelectedRow))
+                    End If
                 Next
             Next
 

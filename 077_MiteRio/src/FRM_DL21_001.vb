@@ -915,10 +915,15 @@ Public Class FRM_DL21_001
 
             ''印刷用テーブル作る
             MDL_DL21_Main.m_dtPrintOn = MDL_DL21_Main.m_dtDenpyo.Clone
+            Dim lstImported As New List(Of Integer)
             For ii As Integer = 0 To rngClm.Length - 1
                 For jj As Integer = 0 To rngClm(ii).RowCount - 1
                     Dim hnum As Integer = rngClm(ii).Row + jj
-                    MDL_DL21_Main.m_dtPrintOn.ImportRow(MDL_DL21_Main.m_dtDenpyo.Rows(hnum))
+                    ' A row covered by two ranges is imported only once.
+                    If Not lstImported.Contains(hnum) Then
+                        lstImported.Add(hnum)
+                        MDL_DL21_Main.m_dtPrintOn.ImportRow(MDL_DL21_Main.m_dtDenpyo.Rows(hnum))
+                    End If
                 Next
             Next
 
