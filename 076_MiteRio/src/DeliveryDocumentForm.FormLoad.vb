@@ -213,7 +213,7 @@ Partial Public Class DeliveryDocumentForm
                             ' If the connection fails, only the upload is skipped; m_PriSkipFl is
                             ' left unchanged, so printing can still run.
                             MessageBox.Show("WebReportデータベースに接続できません。" & vbNewLine & "アップロード処理はスキップします。", C_XLS_SHEET_NM_NOUHIN, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                        ElseIf GetWRUser(CStr(m_dtDenpyo.Rows(0).Item("WR_USER_NAME")).Trim, strMsg) = 0 Then
+                        ElseIf m_dtDenpyo IsNot Nothing AndAlso m_dtDenpyo.Rows.Count > 0 AndAlso GetWRUser(Convert.ToString(m_dtDenpyo.Rows(0).Item("WR_USER_NAME")).Trim, strMsg) = 0 Then
                             '発行元情報
                             If m_Joken.WrOn_Nouhin_Sd Or m_Joken.WrOn_Hikae_Sd Or m_Joken.WrOn_Seq_Sd Or m_Joken.WrOn_Nouhin2_Sd Or m_Joken.WrOn_Jyuryo2_Sd Or m_Joken.WrOn_Nouhin3_Sd Then
                                 'WRアップロード処理を実行しますか？
