@@ -218,7 +218,7 @@ Partial Public Class DeliveryDocumentForm
             spdBody.Visible = False
 
             '処理中画面生成
-            If m_frmSyori IsNot Nothing Then
+            If m_frmSyori Is Nothing Then
                 frmtmpTopGamen = Me
                 m_frmSyori = New FRM_COM09_001(frmtmpTopGamen, True, {"データ取得中", "データ表示中"})
                 m_frmSyori.SetBarValue(1, 0, 0)
