@@ -372,7 +372,7 @@ Partial Public Class DeliveryDocumentForm
 
                                 Call MakeNewPage(iPage, drMeisai)
 
-                                iCol = 0
+                                iCol = -3
                             Else
                                 iCol = iCol + 3
                                 iMeisaiListCnt = iMeisaiListCnt + 1
