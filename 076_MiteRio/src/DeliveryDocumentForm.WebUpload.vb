@@ -235,6 +235,7 @@ Partial Public Class DeliveryDocumentForm
                                     GoTo NEXT_RECORD
                                 End If
                                 bolTrans = True
+                                intErrFl = 0
 
                                 ' Customer fields are cleared before the lookup so a failed lookup
                                 ' cannot leave the previous slip's values in the file name.
@@ -269,6 +270,8 @@ Partial Public Class DeliveryDocumentForm
                                     intErrFl = 1
                                     GoTo NEXT_RECORD
                                 End If
+                            ElseIf bolTrans = False Then
+                                GoTo NEXT_RECORD
                             End If
 
                             '-----------------------------------------------
@@ -279,6 +282,7 @@ Partial Public Class DeliveryDocumentForm
                             intRtn = PrintDenpyo(CType(drs(ii).Item("DATA_NO"), Integer))
 
                             If intRtn < 0 Then
+                                .Report.End()
                                 intErrFl = 1
                                 GoTo NEXT_RECORD
                             End If
@@ -421,6 +425,11 @@ NEXT_MI:
 
 
         Finally
+
+            If m_frmSyori IsNot Nothing Then
+                m_frmSyori.Close()
+                m_frmSyori = Nothing
+            End If
 
             ' When intAbortFl is 1 the report was never started, so there is nothing to end.
             If intAbortFl = 0 Then
