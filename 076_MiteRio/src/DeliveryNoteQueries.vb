@@ -629,7 +629,7 @@ Module DeliveryNoteQueries
             StbSQL.AppendLine(" IsNull(KZ.KOZA_SYU, '') AS KOZA_SYU, ")
             StbSQL.AppendLine(" IsNull(ZE.KAZEI_RM, '') AS KAZEI_RM, ")
             StbSQL.AppendLine(" IsNull(ZE.ZEIRIT_KBN, '') AS ZEIRIT_KBN, ")
-            StbSQL.AppendLine(" IsNull(JI.JIGYOU_NM, 0) AS JIGYOU_NM,  ")
+            StbSQL.AppendLine(" IsNull(JI.JIGYOU_NM, '') AS JIGYOU_NM,  ")
             StbSQL.AppendLine(" IsNull(KA.TAXINVOICE_NO, '') AS TAXINVOICE_NO, ")
             StbSQL.AppendLine(" IsNull(KA.POST_NO, '') AS JISYA_POST_NO, ")
             StbSQL.AppendLine(" IsNull(KA.ADR1, '') AS JISYA_ADR1, ")
