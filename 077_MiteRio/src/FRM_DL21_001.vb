@@ -601,7 +601,7 @@ Public Class FRM_DL21_001
 
             ''発注No
             If Trim(Me.txtHtuNoFr.Text) <> "" And Trim(Me.txtHtuNoTo.Text) <> "" Then
-                If Me.txtHtuNoFr.Text > Me.txtHtuNoTo.Text Then
+                If Me.txtHtuNoFr.Text.Trim.PadLeft(9) > Me.txtHtuNoTo.Text.Trim.PadLeft(9) Then
                     Me.ActiveControl = Me.txtHtuNoTo
                     MessageBox.Show("発注Noの範囲指定が不正です", C_XLS_SHEET_NM_HTU, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     Exit Function
@@ -899,11 +899,16 @@ Public Class FRM_DL21_001
                 Exit Sub
             End If
 
-            ' For the KakouAll flag, at least one of slots 0 and 1 needs a printer. For any other
-            ' flag, slot 2 does.
+            ' For the KakouAll flag, slot 0 needs a printer. For the Sir flag, slot 1 does. For
+            ' any other flag, slot 2 does.
             If MDL_DL21_Main.m_Joken.KakouFl = OrderSlipQuery.ProcessingFlag.KakouAll Then
-                If strPrinterNm(0) = "" And strPrinterNm(1) = "" Then
-                    strMsg = "見積依頼書、注文書の印刷設定がどちらも指定されていません。詳細設定画面で印刷設定をチェックONにしてください"
+                If strPrinterNm(0) = "" Then
+                    strMsg = "見積依頼書の印刷設定が指定されていません。詳細設定画面で見積依頼書の印刷設定をチェックONにしてください"
+                    Exit Sub
+                End If
+            ElseIf MDL_DL21_Main.m_Joken.KakouFl = OrderSlipQuery.ProcessingFlag.Sir Then
+                If strPrinterNm(1) = "" Then
+                    strMsg = "注文書の印刷設定が指定されていません。詳細設定画面で注文書の印刷設定をチェックONにしてください"
                     Exit Sub
                 End If
             Else
@@ -1228,17 +1233,6 @@ Public Class FRM_DL21_001
                             intInsu = intInsu + CDec(dr.Item("INSU"))
                             decJur = decJur + CDec(dr.Item("JUR"))
                     End Select
-
-                    If pageNo = 1 Then
-                        ''**合計金額鑑
-                        .Cell("**合計金額鑑", 0, 0).Attr.Format = "#,##0"
-                        .Cell("**合計金額鑑", 0, 0).Value = DecKin
-                        If DecIjou = 0 Then
-                            .Cell("**鑑タイトル", 0, 0).Value = "御見積合計金額　（税抜）"
-                        Else
-                            .Cell("**鑑タイトル", 0, 0).Value = "御見積合計金額　（税込）"
-                        End If
-                    End If
                 Next
 
                 ''改ページ
@@ -1246,6 +1240,17 @@ Public Class FRM_DL21_001
                 ' The first page is opened only after the totals loop. MakeNewPage does not call
                 ' Page.End for page 1, because no page is open yet.
                 MakeNewPage(pageNo, drArr(0))
+
+                If pageNo = 1 Then
+                    ''**合計金額鑑
+                    .Cell("**合計金額鑑", 0, 0).Attr.Format = "#,##0"
+                    .Cell("**合計金額鑑", 0, 0).Value = DecKin
+                    If DecIjou = 0 Then
+                        .Cell("**鑑タイトル", 0, 0).Value = "御見積合計金額　（税抜）"
+                    Else
+                        .Cell("**鑑タイトル", 0, 0).Value = "御見積合計金額　（税込）"
+                    End If
+                End If
 
                 ' A quote request sets only the total's title cell. Order sheets and processing
                 ' requests also write the pre-tax total cell with a yen-and-dash format.
