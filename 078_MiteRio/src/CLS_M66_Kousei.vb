@@ -77,13 +77,13 @@ Public Class CLS_M66_Kousei
                     ' row.
                     Call SetToStruct(Ds.Tables(0).Rows(irow), KouseiHd)
                     Call SetToStructBd(Ds.Tables(0).Rows(irow), KouseiHd)
+                    ' One entry is added per product. The structure is copied on
+                    ' Add, but the copy holds the same bd reference. So later lines of the
+                    ' product still reach the entry's body list.
+                    PO_DataList.Add(KouseiHd)
                 Else
                     Call SetToStructBd(Ds.Tables(0).Rows(irow), KouseiHd)
                 End If
-                ' One entry is added per result row, not per product. The structure is copied on
-                ' Add, but the copy holds the same bd reference. So all entries for one product
-                ' share a single body list.
-                PO_DataList.Add(KouseiHd)
             Next
 
             Ds.Dispose()
@@ -138,13 +138,14 @@ Public Class CLS_M66_Kousei
         With PI_DataRow
             '項目セット
             KouseiBd.KANSEIHIN_CD = .Item("KANSEIHIN_CD")
+            KouseiBd.LINE_NO = .Item("LINE_NO")
             KouseiBd.HIN_CD = .Item("HIN_CD")
             KouseiBd.SUNPOU_1 = .Item("SUNPOU_1")
             KouseiBd.SUNPOU_2 = .Item("SUNPOU_2")
             KouseiBd.SUNPOU_3 = .Item("SUNPOU_3")
             KouseiBd.SUNPOU_4 = .Item("SUNPOU_4")
-            KouseiBd.HIN_NM = .Item("HIN_NM")
-            KouseiBd.HIN_NM2 = .Item("HIN_NM2")
+            KouseiBd.HIN_NM = If(IsDBNull(.Item("HIN_NM")), "", CStr(.Item("HIN_NM")))
+            KouseiBd.HIN_NM2 = If(IsDBNull(.Item("HIN_NM2")), "", CStr(.Item("HIN_NM2")))
             KouseiBd.INSU = .Item("INSU")
         End With
         ' The header is passed ByRef, so the line is added to the caller's list.
