@@ -881,6 +881,8 @@ Public Class FRM_F01_001
                 ' from overwriting a saved item list. The write must also happen before m_taisyoM
                 ' is reassigned below, so the outgoing master's list is saved under its own name.
                 Call WriteSetteiFile(m_taisyoM)
+                m_filePath(m_taisyoM) = txtFilePath.Text
+                m_chkTitlId(m_taisyoM) = chkKoumokuId.Checked
             End If
 
             '対象マスタ切り替え
@@ -2041,7 +2043,7 @@ Public Class FRM_F01_001
                         Exit Try
                     End If
                 Case enmTaisyo.KousyuTnk
-                    If m_arrID.Count < 6 Then
+                    If m_arrID.Count < 8 Then
                         MessageBox.Show("指定項目が足りません。（事業所コード、鋼種コード、形状コード、単価区分、To寸法１、To寸法２、To寸法４（長さ）、その他設定項目 が必要）", "マスタインポート", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         Exit Try
                     End If
@@ -2177,7 +2179,7 @@ Public Class FRM_F01_001
                                 If strWk.Substring(0, 1) = """" Then
                                     strWk = strWk.Substring(1)
                                 End If
-                                If strWk.Substring(strWk.Length - 1, 1) = """" Then
+                                If strWk <> "" AndAlso strWk.Substring(strWk.Length - 1, 1) = """" Then
                                     strWk = strWk.Substring(0, strWk.Length - 1)
                                 End If
                             End If
@@ -2203,7 +2205,7 @@ Public Class FRM_F01_001
             With spdMain_Sheet1
                 ' Example: header option on and a file of a header plus two data lines followed by
                 ' a blank line gives line = 3, so RowCount = 3 − 1 = 2.
-                .RowCount = line - iLine   '後で調整
+                .RowCount = Math.Max(line - iLine, 0)   '後で調整
                 For i As Integer = 0 To lstTitle.Count - 1
                     ' Widths are recomputed after filling so the data as well as the header fits.
                     .Columns(i).Width = .GetPreferredColumnWidth(i)
@@ -2346,7 +2348,7 @@ Public Class FRM_F01_001
             ' FileInfo is made so its cached state shows the file as gone.
             If fl.Exists Then fl.Delete() : fl = New System.IO.FileInfo(strPath)
 
-            Dim pkg As New ExcelPackage(fl)
+            Using pkg As New ExcelPackage(fl)
             Dim ws As ExcelWorksheet = pkg.Workbook.Worksheets.Add("Sheet1")
 
             ' EPPlus cells are 1-based, so list index i goes to column i + 1, with headers in row
@@ -2368,6 +2370,7 @@ Public Class FRM_F01_001
             ws.Cells.AutoFitColumns()
 
             pkg.Save()
+            End Using
 
             ' Opens the saved workbook in the application associated with .xlsx.
             Process.Start(strPath)
