@@ -346,7 +346,7 @@ Module MDL_F01_ExtraTnk
                         End If
                         ' The range is 0 to 999999.99; 999999.99 is also the To-size of the
                         ' maximum row that Kousin adds.
-                        If (CDec(s) < 0) Or (CInt(s) > 999999.99) Then
+                        If (CDbl(s) < 0) OrElse (CDbl(s) > 999999.99) OrElse (CDec(s) > 999999.99D) Then
                             PO_ErrMsg = strEL & "が範囲外です(指定可能範囲　0～" & CStr(999999.99) & ")     値 = " & s
                             Exit Function
                         End If
@@ -712,7 +712,18 @@ Module MDL_F01_ExtraTnk
                 '.INSERTはLockしない方針なので、必要になったタイミングでLock処理を行うが、作り込みが面倒。
                 '　　　そのため.INSERT時はCheck時にロックしたまま行うようにする	Start ----------------------------------------
                 Case MstDef.defKousin.Add
-                    RtnCode = m_clsExtraTnk.FncInsert(PI_Struct.sTableNm, PI_Struct, False, PO_ErrMsg)
+                    RtnCode = -150
+                    If (PI_Struct.TO_SUNPOU = 999999.99D) Then
+                        RtnCode = m_clsExtraTnk.FncLockMyRec(PI_Struct.sTableNm, PI_Struct, PO_ErrMsg, -1)
+                    End If
+                    If (RtnCode = 0) Then
+                        '同じ取り込み中に先に追加した最大値のレコードは取り込み値で更新する
+                        RtnCode = m_clsExtraTnk.FncUpdate(PI_Struct.sTableNm, PI_Struct, False, PO_ErrMsg)
+                    ElseIf (RtnCode = -150) Then
+                        RtnCode = m_clsExtraTnk.FncInsert(PI_Struct.sTableNm, PI_Struct, False, PO_ErrMsg)
+                    Else
+                        Exit Function
+                    End If
                     If (RtnCode < 0) Then
                         Exit Function
                     Else
