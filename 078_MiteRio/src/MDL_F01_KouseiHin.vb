@@ -188,7 +188,7 @@ Module MDL_F01_KouseiHin
             Next
 
             '残っている最後の製造番号分を処理する
-            If Kousin(struHead, PO_ErrMsg) <> 0 Then
+            If strSeiseibangou.Count > 0 AndAlso Kousin(struHead, PO_ErrMsg) <> 0 Then
                 ' Reports the file's last line number (lines.Length), whichever line of the group
                 ' failed.
                 PO_ErrMsg = CStr(lines.Length - 1 + 1) & "行目" & vbNewLine & PO_ErrMsg   'デバッグ表示とエラー件数をあわせる
