@@ -304,7 +304,7 @@ Module MDL_F01_ExtraTnk
                     If (s.Substring(0, 1) = """") Then
                         s = s.Substring(1)
                     End If
-                    If (s.Substring(s.Length - 1, 1) = """") Then
+                    If (s <> "") AndAlso (s.Substring(s.Length - 1, 1) = """") Then
                         s = s.Substring(0, s.Length - 1)
                     End If
                 End If

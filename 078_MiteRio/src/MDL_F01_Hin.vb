@@ -576,7 +576,7 @@ Module MDL_F01_Hin
                     If wkVal.Substring(0, 1) = """" Then
                         wkVal = wkVal.Substring(1)
                     End If
-                    If wkVal.Substring(wkVal.Length - 1, 1) = """" Then
+                    If wkVal <> "" AndAlso wkVal.Substring(wkVal.Length - 1, 1) = """" Then
                         wkVal = wkVal.Substring(0, wkVal.Length - 1)
                     End If
                 End If

@@ -269,7 +269,7 @@ Exit_Function:
 						setData = setData.Substring(1)
 
 					End If
-					If setData.Substring(setData.Length - 1, 1) = """" Then
+					If setData <> "" AndAlso setData.Substring(setData.Length - 1, 1) = """" Then
 
 						setData = setData.Substring(0, setData.Length - 1)
 

@@ -350,7 +350,7 @@ Module MDL_F01_KouseiHin
                     If strValue.Substring(0, 1) = """" Then
                         strValue = strValue.Substring(1)
                     End If
-                    If strValue.Substring(strValue.Length - 1, 1) = """" Then
+                    If strValue <> "" AndAlso strValue.Substring(strValue.Length - 1, 1) = """" Then
                         strValue = strValue.Substring(0, strValue.Length - 1)
                     End If
                 End If
@@ -486,7 +486,7 @@ Module MDL_F01_KouseiHin
                     If strValue.Substring(0, 1) = """" Then
                         strValue = strValue.Substring(1)
                     End If
-                    If strValue.Substring(strValue.Length - 1, 1) = """" Then
+                    If strValue <> "" AndAlso strValue.Substring(strValue.Length - 1, 1) = """" Then
                         strValue = strValue.Substring(0, strValue.Length - 1)
                     End If
                 End If

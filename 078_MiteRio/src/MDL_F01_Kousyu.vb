@@ -218,7 +218,7 @@ Module MDL_F01_Kousyu
                         strW = strW.Substring(1)
                     End If
 
-                    If strW.Substring(strW.Length - 1, 1) = """" Then
+                    If strW <> "" AndAlso strW.Substring(strW.Length - 1, 1) = """" Then
                         strW = strW.Substring(0, strW.Length - 1)
                     End If
                 End If

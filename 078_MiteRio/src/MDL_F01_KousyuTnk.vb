@@ -418,7 +418,7 @@ Exit_Function:
                         strVal = strVal.Substring(1)
                     End If
 
-                    If strVal.Substring(strVal.Length - 1, 1) = """" Then
+                    If strVal <> "" AndAlso strVal.Substring(strVal.Length - 1, 1) = """" Then
                         strVal = strVal.Substring(0, strVal.Length - 1)
                     End If
                 End If

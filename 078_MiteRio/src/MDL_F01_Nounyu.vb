@@ -263,7 +263,7 @@ Module MDL_F01_Nounyu
                     ' Only one leading and one trailing double quote are removed, after trimming,
                     ' so spaces inside the quotes are kept.
                     If SrcVal.Substring(0, 1) = Chr(34) Then SrcVal = SrcVal.Substring(1)
-                    If SrcVal.Substring(SrcVal.Length - 1, 1) = Chr(34) Then SrcVal = SrcVal.Substring(0, SrcVal.Length - 1)
+                    If SrcVal <> "" AndAlso SrcVal.Substring(SrcVal.Length - 1, 1) = Chr(34) Then SrcVal = SrcVal.Substring(0, SrcVal.Length - 1)
                 End If
 
                 Select Case m_arrID(i)

@@ -553,7 +553,7 @@ Module MDL_F01_Sirsk
                     If wrkSrc.Substring(0, 1) = ControlChars.Quote Then
                         wrkSrc = wrkSrc.Substring(1)
                     End If
-                    If wrkSrc.Substring(wrkSrc.Length - 1, 1) = ControlChars.Quote Then
+                    If wrkSrc <> "" AndAlso wrkSrc.Substring(wrkSrc.Length - 1, 1) = ControlChars.Quote Then
                         wrkSrc = wrkSrc.Substring(0, wrkSrc.Length - 1)
                     End If
                 End If

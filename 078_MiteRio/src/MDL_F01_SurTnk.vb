@@ -330,7 +330,7 @@ Module MDL_F01_SurTnk
                     ' One quote is removed from each end after trimming, so spaces inside the
                     ' quotes are kept. For example, "A01" becomes A01.
                     If val.Substring(0, 1) = """" Then val = val.Substring(1)
-                    If val.Substring(val.Length - 1, 1) = """" Then val = val.Substring(0, val.Length - 1)
+                    If val <> "" AndAlso val.Substring(val.Length - 1, 1) = """" Then val = val.Substring(0, val.Length - 1)
                 End If
                 '項目IDで条件分岐
                 Select Case CInt(m_arrID(i))
