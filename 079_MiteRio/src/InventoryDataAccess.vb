@@ -168,10 +168,10 @@ Friend Module InventoryDataAccess
                 If objTrans < 0 Then
                     If objTrans = Com01Def.Com01Err.LockErr Then
                         PO_ErrMsg = "他端末または自端末で処理中のため、既存在庫登録データの削除に失敗しました。"
-                        PO_ErrMsg = PO_ErrMsg & "（倉庫商品累計　倉庫コード[" & m_Joken.SoukoCd & "]　商品コード[" & strHinCD & "]）"
+                        PO_ErrMsg = PO_ErrMsg & "（倉庫商品累計　倉庫コード[" & CType(drNewRow("SOUKO_CD"), String) & "]　商品コード[" & strHinCD & "]）"
                     Else
                         PO_ErrMsg = "既存在庫登録データの削除に失敗しました。"
-                        PO_ErrMsg = PO_ErrMsg & "（倉庫商品累計　倉庫コード[" & m_Joken.SoukoCd & "]　商品コード[" & strHinCD & "]）"
+                        PO_ErrMsg = PO_ErrMsg & "（倉庫商品累計　倉庫コード[" & CType(drNewRow("SOUKO_CD"), String) & "]　商品コード[" & strHinCD & "]）"
                     End If
                     Exit Try
                 End If
@@ -251,15 +251,15 @@ Friend Module InventoryDataAccess
                             ' this row's delete and insert.
                             If objTrans = Com01Def.Com01Err.PrKeyErr Then
                                 PO_ErrMsg = "他の端末または他の処理で同じ主キーをもつデータが登録されたため登録できませんでした。"
-                                PO_ErrMsg = PO_ErrMsg & "（倉庫商品累計　倉庫コード[" & m_Joken.SoukoCd & "]　商品コード[" & strHinCD & "]）"
+                                PO_ErrMsg = PO_ErrMsg & "（倉庫商品累計　倉庫コード[" & CType(drNewRow("SOUKO_CD"), String) & "]　商品コード[" & strHinCD & "]）"
                                 Exit Try
                             ElseIf objTrans = Com01Def.Com01Err.LockErr Then
                                 PO_ErrMsg = "他の端末または他の処理で処理中のため、追加処理ができませんでした。"
-                                PO_ErrMsg = PO_ErrMsg & "（倉庫商品累計　倉庫コード[" & m_Joken.SoukoCd & "]　商品コード[" & strHinCD & "]）"
+                                PO_ErrMsg = PO_ErrMsg & "（倉庫商品累計　倉庫コード[" & CType(drNewRow("SOUKO_CD"), String) & "]　商品コード[" & strHinCD & "]）"
                                 Exit Try
                             Else
                                 PO_ErrMsg = "在庫登録データの追加に失敗しました。"
-                                PO_ErrMsg = PO_ErrMsg & "（倉庫商品累計　倉庫コード[" & m_Joken.SoukoCd & "]　商品コード[" & strHinCD & "]）"
+                                PO_ErrMsg = PO_ErrMsg & "（倉庫商品累計　倉庫コード[" & CType(drNewRow("SOUKO_CD"), String) & "]　商品コード[" & strHinCD & "]）"
                                 Exit Try
                             End If
                         End If
