@@ -662,7 +662,7 @@ Public Class OpeningStockForm
 
     '表示領域左端の変更
     Private Sub spdMaster_LeftChange(ByVal sender As Object, ByVal e As FarPoint.Win.Spread.LeftChangeEventArgs) Handles spdMaster.LeftChange
-        If m_curEditor IsNot Nothing Then
+        If spdMaster.ActiveSheet.RowCount > 0 Then
             ' Frozen columns do not scroll horizontally, so an editor over one of them needs no
             ' repositioning.
             If m_curCol >= spdMaster.ActiveSheet.FrozenColumnCount Then
@@ -678,7 +678,7 @@ Public Class OpeningStockForm
 
     '表示領域上部の変更
     Private Sub spdMaster_TopChange(ByVal sender As Object, ByVal e As FarPoint.Win.Spread.TopChangeEventArgs) Handles spdMaster.TopChange
-        If m_curEditor IsNot Nothing Then
+        If spdMaster.ActiveSheet.RowCount > 0 Then
             ' Frozen rows do not scroll vertically, so the editor only follows rows below them.
             If m_curRow >= spdMaster.ActiveSheet.FrozenRowCount Then
                 ResizeEditor()
@@ -1302,7 +1302,7 @@ Public Class OpeningStockForm
                         e.Handled = True
                         HideEditor()
                         tmpRow = m_curRow
-                        tmpCol = enmCol.Cnter
+                        tmpCol = enmCol.StKaznKinNuki
                         ShowEditor(tmpRow, tmpCol)
                     End If
             End Select
@@ -1853,9 +1853,11 @@ Public Class OpeningStockForm
                         '新規入力行か否か
                         If .Cells(ii, enmCol.TrkYmd).Text <> "" OrElse CBool(.Cells(ii, enmCol.DelBtn).Value) = False Then
                             dt.Rows.Add(dr)
-                            FK01.FK01_WriteOpeLog("更新", "倉庫コード：" & txtSoukoCd.Text & ", 在庫開始日: " & lblZaikoKaisiYmd.Text & ", 商品コード: " & .Cells(ii, enmCol.HinCd).Text)
-                        Else
-                            FK01.FK01_WriteOpeLog("削除", "倉庫コード：" & txtSoukoCd.Text & ", 在庫開始日: " & lblZaikoKaisiYmd.Text & ", 商品コード: " & .Cells(ii, enmCol.HinCd).Text)
+                            If CBool(.Cells(ii, enmCol.DelBtn).Value) = False Then
+                                FK01.FK01_WriteOpeLog("更新", "倉庫コード：" & txtSoukoCd.Text & ", 在庫開始日: " & lblZaikoKaisiYmd.Text & ", 商品コード: " & .Cells(ii, enmCol.HinCd).Text)
+                            Else
+                                FK01.FK01_WriteOpeLog("削除", "倉庫コード：" & txtSoukoCd.Text & ", 在庫開始日: " & lblZaikoKaisiYmd.Text & ", 商品コード: " & .Cells(ii, enmCol.HinCd).Text)
+                            End If
                         End If
                     End If
                 Next
