@@ -36,11 +36,10 @@ Public Class CostRecalcCountForm
 
         Try
 
-            '年度保守設定値にセット
-            nCALC_GENKA_KAISUU = cboKaisu.SelectedIndex + 1
+            Dim nNewKaisuu As Integer = cboKaisu.SelectedIndex + 1
 
             'SQL作成
-            Dim strSQL As String = "UPDATE C15_UNYO SET UNYO_VAL = " & nCALC_GENKA_KAISUU & " WHERE PG_ID='" & Replace(gstrPgID, "'", "''") & "' AND UNYO_KEY ='CALC_GENKA_KAISUU' AND KAISYA_CD ='" & Replace(gstrKaiCd, "'", "''") & "'"
+            Dim strSQL As String = "UPDATE C15_UNYO SET UNYO_VAL = " & nNewKaisuu & " WHERE PG_ID='" & Replace(gstrPgID, "'", "''") & "' AND UNYO_KEY ='CALC_GENKA_KAISUU' AND KAISYA_CD ='" & Replace(gstrKaiCd, "'", "''") & "'"
             Dim cnt As Integer = 0
 
             '更新処理実行
@@ -48,6 +47,9 @@ Public Class CostRecalcCountForm
                 strMsg = "運用設定の更新に失敗しました"
                 Exit Try
             End If
+
+            '年度保守設定値にセット
+            nCALC_GENKA_KAISUU = nNewKaisuu
 
             Me.Close()
 
