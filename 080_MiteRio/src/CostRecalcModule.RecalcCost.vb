@@ -243,7 +243,7 @@ Partial Module CostRecalcModule
 
                             udtFK11RuikeiSum.Initialize()
                             subRet = GetRuikeiSum(
-                                        useNskHead.SYUSOUKO_CD,
+                                        If(Trim(useNskHead.SYUSOUKO_CD) <> "", Trim(useNskHead.SYUSOUKO_CD), Trim(useNskBody.SOUKO_CD)),
                                         useNskBody.HIN_CD, useNskBody.SUNPOU_1, useNskBody.SUNPOU_2, useNskBody.SUNPOU_3, useNskBody.SUNPOU_4,
                                         gunyZAIKO_KAISI_YMD, useNskHead.DEN_YMD,
                                         udtFK11RuikeiSum, PO_ErrMsg, "7", useNskHead.DATA_NO,
@@ -587,6 +587,7 @@ Partial Module CostRecalcModule
 
                                 ' Each Bd row adds one entry keyed by GROUP_NO. A K13 row supplies
                                 ' SEI_JUR, and any other row supplies BAC_JUR and BAC_GENKA.
+                                udtCalcScrap.Initialize()
                                 udtCalcScrap.GNO = useMacBdHead.Bd.Item(intCalcSura3_Loop).GROUP_NO
 
                                 If useMacBdHead.Bd.Item(intCalcSura3_Loop).DENKU_CD = "K13" Then
@@ -918,16 +919,16 @@ Partial Module CostRecalcModule
                             udtInfoRuiZeioff.MEI_SEQ = usePrdBody.MEI_SEQ
 
                             If usePrdBody.Z_G_TANKA_KBN = "K" Then
-                                If usePrdBody.Z_TANKA = 0 Or usePrdBody.Z_JUR = 0 Then
-                                    udtInfoRuiZeioff.ZEIOFF = usePrdBody.Z_KIN
+                                If gen_Tanka = 0 Or usePrdBody.Z_JUR = 0 Then
+                                    udtInfoRuiZeioff.ZEIOFF = gen_Kin
                                 Else
-                                    udtInfoRuiZeioff.ZEIOFF = usePrdBody.Z_JUR * usePrdBody.Z_TANKA
+                                    udtInfoRuiZeioff.ZEIOFF = usePrdBody.Z_JUR * gen_Tanka
                                 End If
                             Else
-                                If usePrdBody.Z_TANKA = 0 Or usePrdBody.Z_INSU = 0 Then
-                                    udtInfoRuiZeioff.ZEIOFF = usePrdBody.Z_KIN
+                                If gen_Tanka = 0 Or usePrdBody.Z_INSU = 0 Then
+                                    udtInfoRuiZeioff.ZEIOFF = gen_Kin
                                 Else
-                                    udtInfoRuiZeioff.ZEIOFF = usePrdBody.Z_INSU * usePrdBody.Z_TANKA
+                                    udtInfoRuiZeioff.ZEIOFF = usePrdBody.Z_INSU * gen_Tanka
                                 End If
                             End If
 
@@ -982,16 +983,16 @@ Partial Module CostRecalcModule
                             udtInfoRuiZeioff.MEI_SEQ = usePrdBody.MEI_SEQ
 
                             If usePrdBody.N_G_TANKA_KBN = "K" Then
-                                If usePrdBody.N_TANKA = 0 Or usePrdBody.N_JUR = 0 Then
-                                    udtInfoRuiZeioff.ZEIOFF = usePrdBody.N_KIN
+                                If gen_Tanka = 0 Or usePrdBody.N_JUR = 0 Then
+                                    udtInfoRuiZeioff.ZEIOFF = LstInsertWk.GEN_ZEIOFF
                                 Else
-                                    udtInfoRuiZeioff.ZEIOFF = usePrdBody.N_JUR * usePrdBody.N_TANKA
+                                    udtInfoRuiZeioff.ZEIOFF = usePrdBody.N_JUR * gen_Tanka
                                 End If
                             Else
-                                If usePrdBody.N_TANKA = 0 Or usePrdBody.N_INSU = 0 Then
-                                    udtInfoRuiZeioff.ZEIOFF = usePrdBody.N_KIN
+                                If gen_Tanka = 0 Or usePrdBody.N_INSU = 0 Then
+                                    udtInfoRuiZeioff.ZEIOFF = LstInsertWk.GEN_ZEIOFF
                                 Else
-                                    udtInfoRuiZeioff.ZEIOFF = usePrdBody.N_INSU * usePrdBody.N_TANKA
+                                    udtInfoRuiZeioff.ZEIOFF = usePrdBody.N_INSU * gen_Tanka
                                 End If
                             End If
                             If gkinoPRD_INPUT_NYU_ROW = True Then
