@@ -253,6 +253,7 @@ Partial Module CostRecalcModule
             SQL.AppendLine(" ELSE B.K_KIN END AS KIN ")
             SQL.AppendLine(" FROM D62_PRD_BD AS B ")
             SQL.AppendLine(" LEFT JOIN D61_PRD_HD AS H ON H.DATA_NO =B.DATA_NO AND H.KAISYA_CD = B.KAISYA_CD ")
+            SQL.AppendLine(" WHERE B.KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
             SQL.AppendLine(" ) AS PRD_MEI ")
             SQL.AppendLine(" GROUP BY PRD_MEI.DATA_NO ")
 
