@@ -398,9 +398,12 @@ Partial Module CostRecalcModule
                 Next
             End If
             ' ----コミット --------------------------------------------------
-            gcnnMain.Commit()
-            ' Cleared after Commit so Finally does not roll back the committed work. Commit's
-            ' result is not checked.
+            Ret = gcnnMain.Commit()
+            If Ret <> Com01Def.Com01Err.Ok Then
+                PO_ErrMsg = "コミットに失敗しました。"
+                Exit Try
+            End If
+            ' Cleared after a successful Commit so Finally does not roll back the committed work.
             bCommited = False
 
             iRtn = 0

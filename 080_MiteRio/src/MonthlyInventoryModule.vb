@@ -132,7 +132,10 @@ Module MonthlyInventoryModule
             '進捗バー増やす
             frmWait.SetBarValue(6, 0, 5)
 
-            gcnnMain.Commit()
+            If gcnnMain.Commit() <> Com01Def.Com01Err.Ok Then
+                PO_ErrMsg = "コミットに失敗しました。"
+                Exit Try
+            End If
             bolTrans = False
 
             intRtn = 0

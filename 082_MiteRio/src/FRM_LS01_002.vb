@@ -664,7 +664,10 @@ Partial Public Class FRM_LS01_002
 
             If MDL_LS01_001.SaveUserJoken(PI_JokenNm, PI_Joken, PO_ErrMsg) < 0 Then Exit Function
 
-            FK01.gcnnMain.Commit()
+            If FK01.gcnnMain.Commit() <> 0 Then
+                PO_ErrMsg = "コミットに失敗しました。"
+                Exit Function
+            End If
             blnTrans = False
 
             UpdateJokenDB = 0

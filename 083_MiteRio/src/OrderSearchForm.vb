@@ -918,7 +918,10 @@ Partial Public Class OrderSearchForm
 
             If CellDefinitions.SaveUserJoken(PI_JokenNm, PI_Joken, strErrMsg) < 0 Then Exit Function
 
-            FK01.gcnnMain.Commit()
+            If FK01.gcnnMain.Commit() <> 0 Then
+                strErrMsg = "コミットに失敗しました。"
+                Exit Function
+            End If
             blnTrans = False
 
             UpdateJokenDB = 0
