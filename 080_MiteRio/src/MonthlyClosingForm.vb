@@ -226,6 +226,7 @@ Public Class MonthlyClosingForm
             If txtYM.Modified Then
                 '期間を取得する
                 If GetKikan(txtYM.Text, ERR_MSG) <> 0 Then
+                    lblKikan.Text = ""
                     Exit Sub
                 End If
                 ' g_strKikanFrom and g_strKikanTo have already been overwritten by GetKikan here,
@@ -250,6 +251,9 @@ Public Class MonthlyClosingForm
 
         Finally
             txtYM.Modified = False
+            If ERR_MSG <> "" Then
+                MessageBox.Show(ERR_MSG, "月次処理", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            End If
 
         End Try
 
@@ -608,7 +612,7 @@ Public Class MonthlyClosingForm
             End If
 
             '入力可能年月日の更新
-            If chkInpYmdUpdate.Checked = True AndAlso gunyINP_MAX_YMD < g_strKikanTo Then
+            If chkInpYmdUpdate.Checked = True AndAlso gunyINP_MAX_YMD <= g_strKikanTo Then
                 PO_ErrMsg = "実行後の入力可能年月日自の日付が、至の日付を越えてしまいます。" & vbCr &
                             "先に、「運用設定」→「入力可能年月日至」の日付を変更してください"
                 Exit Function
@@ -654,6 +658,7 @@ Public Class MonthlyClosingForm
                 If rtnCode = 0 Then
                     Dim frm As New MikeijouCheckForm(listMikeijou)
                     frm.ShowDialog(Me)
+                    frm.Dispose()
                     frm = Nothing
                 End If
                 If rtnCode = 15 Then
