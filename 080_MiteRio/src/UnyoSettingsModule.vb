@@ -98,7 +98,7 @@ Module UnyoSettingsModule
     ''' 未計上データのチェック
     ''' </summary>
     ''' <returns>-255：エラー／0:チェックOK／15:エラー15(表示あり)</returns>
-    Public Function GetMikeijouCheck(ByRef PO_MikeijouList As List(Of String), PO_ErrMsg As String) As Integer
+    Public Function GetMikeijouCheck(ByRef PO_MikeijouList As List(Of String), ByRef PO_ErrMsg As String) As Integer
 
         Dim strSQL As New System.Text.StringBuilder
         Dim strWhere As String
