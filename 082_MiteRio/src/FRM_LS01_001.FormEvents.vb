@@ -138,6 +138,7 @@ Partial Public Class FRM_LS01_001
                 Dim toTempYmd As String = ""
                 FK01.FK01_CalcMonSimYmd(Format(CDate(FK01.gcnnMain.GetSvrTime(False)), "yyyyMMdd"), toTempYmd)
                 toTempYmd = Com06_99toDD(toTempYmd)
+                Dim toEndYmd As String = toTempYmd
                 toTempYmd = toTempYmd.Substring(0, 4) & "/" & toTempYmd.Substring(4, 2) & "/" & toTempYmd.Substring(6, 2)
                 ' Minus one month plus one day gives the period start, e.g. 20240420 becomes
                 ' 20240321. DateAdd clamps to the month end, so 20240331 gives 20240229 and then
@@ -145,12 +146,9 @@ Partial Public Class FRM_LS01_001
                 toTempYmd = Format(DateAdd("m", -1, CDate(toTempYmd)), "yyyy/MM/dd")
                 toTempYmd = Format(DateAdd("d", 1, CDate(toTempYmd)), "yyyyMMdd")
                 Me.txtDenYmdFr.Text = toTempYmd
-                toTempYmd = toTempYmd.Substring(0, 4) & "/" & toTempYmd.Substring(4, 2) & "/" & toTempYmd.Substring(6, 2)
-                ' Plus one month minus one day recovers the period end, e.g. 20240321 gives
-                ' 20240420 and 20240301 gives 20240331.
-                toTempYmd = Format(DateAdd("m", +1, CDate(toTempYmd)), "yyyy/MM/dd")
-                toTempYmd = Format(DateAdd("d", -1, CDate(toTempYmd)), "yyyyMMdd")
-                Me.txtDenYmdTo.Text = toTempYmd
+                ' The period end shown is the closing date computed above, e.g. 20240420 stays
+                ' 20240420 and 20240330 stays 20240330.
+                Me.txtDenYmdTo.Text = toEndYmd
             End If
 
             Me.txtChgYmdFr.Text = ""
