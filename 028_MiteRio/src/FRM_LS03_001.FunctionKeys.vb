@@ -402,7 +402,7 @@ Partial Public Class FRM_LS03_001
             frmKoumoku = New FRM_FK12_001("LS03", "仕入明細表")
 
             ' F9 shows as in use while the item dialog is open. Cancelling jumps to Finally, which
-            ' closes the dialog and restores F9.
+            ' disposes the dialog and restores F9.
             SyoriBtnChg(SyoriBtnIdxCom.F9, SyoriBtnState.InUse)
             If frmKoumoku.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then
                 Exit Try
@@ -506,7 +506,7 @@ Partial Public Class FRM_LS03_001
 
             Try
                 If frmKoumoku IsNot Nothing Then
-                    frmKoumoku.Close()
+                    frmKoumoku.Dispose()
                     frmKoumoku = Nothing
                 End If
             Catch ex As Exception

@@ -469,7 +469,7 @@ RETRY_READ_NSKINP_HWND:
             'Excel変換範囲指定
             PrevForm = New FRM_FK12_001("LZ63", "切断明細表")
             SyoriBtnChg(SyoriBtnIdxCom.F9, SyoriBtnState.InUse)
-            ' If the range dialog is not confirmed, the export ends here. The Finally block closes
+            ' If the range dialog is not confirmed, the export ends here. The Finally block disposes
             ' PrevForm and returns F9 to CanUse.
             If PrevForm.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then
                 Exit Sub
@@ -584,7 +584,7 @@ RETRY_READ_NSKINP_HWND:
 
             Try
                 If Not PrevForm Is Nothing Then
-                    PrevForm.Close()
+                    PrevForm.Dispose()
                     PrevForm = Nothing
                 End If
             Catch ex As Exception

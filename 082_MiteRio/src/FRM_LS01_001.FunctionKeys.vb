@@ -353,7 +353,7 @@ Partial Public Class FRM_LS01_001
 
 			Try
 				If MainDlg IsNot Nothing Then
-					MainDlg.Close()
+					MainDlg.Dispose()
 					MainDlg = Nothing
 				End If
 			Catch ex As Exception

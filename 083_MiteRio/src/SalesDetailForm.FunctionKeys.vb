@@ -424,7 +424,7 @@ Partial Public Class SalesDetailForm
             End Try
             Try
                 If frmFK11 IsNot Nothing Then
-                    frmFK11.Close()
+                    frmFK11.Dispose()
                     frmFK11 = Nothing
                 End If
             Catch ex As Exception
