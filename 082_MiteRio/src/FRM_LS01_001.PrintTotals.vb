@@ -104,6 +104,7 @@ Partial Public Class FRM_LS01_001
                 Else
                     .Cell("**員数タイトル").Value = "員数"
                     .Cell("**重量タイトル").Value = "重量"
+                    .Cell("**長さタイトル").Value = "長さ"
                     .Cell("**金額タイトル").Value = "金額"
                 End If
 
@@ -212,6 +213,7 @@ Partial Public Class FRM_LS01_001
                 Else
                     .Cell("**員数タイトル").Value = "員数"
                     .Cell("**重量タイトル").Value = "重量"
+                    .Cell("**長さタイトル").Value = "長さ"
                     .Cell("**金額タイトル").Value = "金額"
                 End If
 
