@@ -37,6 +37,7 @@ Partial Module MDL_LS01_001
 
                 Htu_State = Htu_State & CStr(2)
             End If
+            If Htu_State = "" Then Htu_State = "NULL"
             ' The leading space keeps this fragment apart from whatever text the caller places in
             ' front of it.
             ret_Str.AppendLine(" HH.HTU_STATE IN (" & Htu_State & ") AND ")
