@@ -327,10 +327,7 @@ Partial Module MDL_LS01_001
 
             '加工区分(すべて以外の場合設定される）
             If PI_Joken.KakouKbn <> enmJokenKakouKbn.All Then
-                ' In the tax half the processing filter tests the supplier's KAKOU_PRN_FL, while
-                ' the first half tests the header's HH.KAKOU_FL. Both take the same CInt of the
-                ' enum value.
-                strSQL.AppendLine("SK.KAKOU_PRN_FL = " & CInt(PI_Joken.KakouKbn) & " AND ")
+                strSQL.AppendLine("HH.KAKOU_FL = " & CInt(PI_Joken.KakouKbn) & " AND ")
             End If
 
             strSQL.AppendLine("HH.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")

@@ -392,7 +392,7 @@ Partial Module MDL_LS01_001
 
 
         If PI_Joken.KakouKbn <> enmJokenKakouKbn.All Then
-            sb.AppendLine("SK.KAKOU_PRN_FL = " & PI_Joken.KakouKbn & " AND ")
+            sb.AppendLine("HH.KAKOU_FL = " & PI_Joken.KakouKbn & " AND ")
         End If
 
         sb.AppendLine(" HH.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
