@@ -428,7 +428,7 @@ Partial Module MDL_LS01_001
                 wDr = wDt.Rows.Find(wJokenNm & "HinBnrCd4")
                 If (wDr IsNot Nothing) Then .HinBnrCd4 = wDr.Item("UNYO_VAL")
 
-                wDr = wDt.Rows.Find(wJokenNm & "2")
+                wDr = wDt.Rows.Find(wJokenNm & "HinBnrCd5")
                 If (wDr IsNot Nothing) Then .HinBnrCd5 = wDr.Item("UNYO_VAL")
 
                 wDr = wDt.Rows.Find(wJokenNm & "HinBnrCd6")
