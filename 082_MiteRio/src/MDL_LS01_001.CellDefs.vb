@@ -127,7 +127,7 @@ Partial Module MDL_LS01_001
                 WL_CellDef.cellWidth = 150
 
             Case ("直送先〒")
-                WL_CellDef.fieldSQL = "HH.CHOKUSO_NM2, HH.POST_NO AS CHOKUSO_POST_NO"
+                WL_CellDef.fieldSQL = "HH.POST_NO AS CHOKUSO_POST_NO"
                 WL_CellDef.fieldNm = "CHOKUSO_POST_NO"
                 WL_CellDef.cellWidth = 80
 
