@@ -211,6 +211,7 @@ Partial Module MDL_LS01_001
 
             ' ''ORDER BY順
             SQLSb.Append("ORDER BY ")
+            Dim blnSortAdded As Boolean = False
             ' Key n uses MeisaiSortDef(n - 1), which relies on SetSortDef adding exactly three
             ' entries in key order.
             For intLoopMei = 1 To 3
@@ -219,10 +220,11 @@ Partial Module MDL_LS01_001
                     m_curJoken.ColNm_Key(intLoopMei) = ""
                     m_curJoken.ColNm_KeyRm(intLoopMei) = ""
                 Else
-                    If intLoopMei <> 1 Then
+                    If blnSortAdded Then
                         SQLSb.Append(", ")
                     End If
                     SQLSb.Append(MeisaiSortDef(intLoopMei - 1).Sort_SQL & " ASC ")
+                    blnSortAdded = True
 
                     m_curJoken.ColNm_Key(intLoopMei) = MeisaiSortDef(intLoopMei - 1).KeyCd_FieldNm.Trim
                     m_curJoken.ColNm_KeyRm(intLoopMei) = MeisaiSortDef(intLoopMei - 1).KeyNm_FieldNm.Trim
@@ -231,7 +233,10 @@ Partial Module MDL_LS01_001
             Next
             ' Order number and line number break ties among equal sort keys, so the lines of one
             ' order stay together in line order.
-            SQLSb.AppendLine(", HH.HDATA_NO ASC, HB.LINE_NO ASC ")
+            If blnSortAdded Then
+                SQLSb.Append(", ")
+            End If
+            SQLSb.AppendLine("HH.HDATA_NO ASC, HB.LINE_NO ASC ")
 
             '検索処理実行
             If gcnnMain.ExecuteAdapter(SQLSb.ToString(), PO_ds, "") < 0 Then
