@@ -170,14 +170,16 @@ Partial Module CellDefinitions
 
             WSQL.Append("ORDER BY ")
             ' sortDefList(k - 1) pairs with Key(k) because SetSortDef adds exactly one entry per
-            ' key slot, in order. Every slot except the first gets a comma before it.
+            ' key slot, in order. Every key after the first one used gets a comma before it.
+            Dim sortAdded As Boolean = False
             For k As Integer = 1 To 3
                 If m_curJoken.Key(k) = "" Then
                     m_curJoken.ColNm_Key(k) = ""
                     m_curJoken.ColNm_KeyRm(k) = ""
                 Else
-                    If k <> 1 Then WSQL.Append(", ")
+                    If sortAdded Then WSQL.Append(", ")
                     WSQL.Append(sortDefList(k - 1).Sort_SQL & " ASC ")
+                    sortAdded = True
 
                     m_curJoken.ColNm_Key(k) = sortDefList(k - 1).KeyCd_FieldNm.Trim
                     m_curJoken.ColNm_KeyRm(k) = sortDefList(k - 1).KeyNm_FieldNm.Trim
@@ -188,7 +190,8 @@ Partial Module CellDefinitions
             Next
             ' Slip number and line number break ties, so lines with equal keys come back in a
             ' stable order.
-            WSQL.AppendLine(", UH.DATA_NO ASC, UB.LINE_NO ASC ")
+            If sortAdded Then WSQL.Append(", ")
+            WSQL.AppendLine("UH.DATA_NO ASC, UB.LINE_NO ASC ")
 
             If FK01.gcnnMain.ExecuteAdapter(WSQL.ToString, PO_ds, "") < 0 Then
                 PO_ErrMsg = "売上データの読み込みに失敗しました"
