@@ -137,7 +137,8 @@ Partial Public Class FRM_LS01_001
 
 							Case Else 'エラー
 								' Any result other than 0 or 15 ends the handler. ReadPgHandle has
-								' already put its reason in strErrMsg.
+								' already shown its reason, so it is not shown again.
+								strErrMsg = ""
 								Exit Sub
 
 						End Select

@@ -429,6 +429,7 @@ Partial Public Class SalesDetailForm
                         Exit Do
                     End If
                 Else
+                    strErrMsg = ""
                     Exit Sub
                 End If
             Loop
