@@ -420,10 +420,10 @@ Partial Module MDL_LS03_001
                 udtCell.cellType = enmCellType.Kousa
                 udtCell.cellWidth = 120
 
-            ' An empty name returns a spacer column. Its header is one full-width space, and it
-            ' has no field.
+            ' An empty name returns a spacer column. Its header is empty, so GetData can remove
+            ' trailing blank columns, and it has no field.
             Case ""
-                udtCell.JpnNm = "　"
+                udtCell.JpnNm = ""
 
             Case Else
                 ' Unknown names are reported to the user but do not stop processing. The caller

@@ -1902,9 +1902,10 @@ Module CutDetailReport
             Case "LOT区分"
                 _cellDef.fieldNm = "LOT_FL"
                 _cellDef.cellWidth = 50
-            ' Blank spacer column: the header is a full-width space and no field is read.
+            ' Blank spacer column: the header is empty, so GetData can drop trailing blank
+            ' columns, and no field is read.
             Case ""
-                _cellDef.JpnNm = "　"
+                _cellDef.JpnNm = ""
             Case Else
                 ' An unknown ID still returns a cell with the defaults from Initialize; the
                 ' message is the only sign of it.

@@ -483,10 +483,10 @@ Partial Module MDL_LS01_001
                 WL_CellDef.cellType = enmCellType.Kousa
                 WL_CellDef.cellWidth = 120
 
-            ' An empty caption makes a blank column with a full-width space as its header. No SQL
-            ' is set and no warning is shown.
+            ' An empty caption makes a blank column with an empty header, so GetData can remove
+            ' trailing blank columns. No SQL is set and no warning is shown.
             Case ("")
-                WL_CellDef.JpnNm = "　"
+                WL_CellDef.JpnNm = ""
             ' For an unknown caption, the message is shown and the function still returns a
             ' CellDef. That CellDef holds only the ID, the header and the Initialize defaults.
             Case Else

@@ -508,10 +508,10 @@ Partial Module CellDefinitions
                 mc_stcRet.cellWidth = 120
 
 
-            ' An empty name yields a placeholder column: the header is a full-width space, no
-            ' field is set, and no warning is shown.
+            ' An empty name yields a placeholder column: the header is empty, so GetData can
+            ' remove trailing blank columns, no field is set, and no warning is shown.
             Case ""
-                mc_stcRet.JpnNm = "　"
+                mc_stcRet.JpnNm = ""
             ' An unknown name only shows a message. The CellDef is still returned with its
             ' initialized defaults plus ID and JpnNm, and no field is set, so the caller keeps
             ' going with it.

@@ -920,9 +920,9 @@ Exit_Renamed:
     ''' <returns></returns>
     ''' <remarks></remarks>
     Private Function SqlNum(ByVal PI_Value As String) As String
-        ' Returns the text unchanged when IsNumeric accepts it, such as "12.5". Anything else,
-        ' including an empty string, becomes NULL.
-        If IsNumeric(PI_Value) Then Return PI_Value
+        ' Returns the number as plain invariant text when IsNumeric accepts it, so "1,000" becomes
+        ' "1000" and "12.5" stays "12.5". Anything else, including an empty string, becomes NULL.
+        If IsNumeric(PI_Value) Then Return CDec(PI_Value).ToString(System.Globalization.CultureInfo.InvariantCulture)
         Return "NULL"
     End Function
     ''' <summary>
@@ -2472,8 +2472,8 @@ Exit_Renamed:
                 respone.cellType = enmCellType.Kousa
                 respone.cellWidth = 120
             Case ""
-                ' An empty ID gets a header of one full-width space, not an empty string.
-                respone.JpnNm = "　"
+                ' An empty ID gets an empty header, so GetData can remove trailing blank columns.
+                respone.JpnNm = ""
             Case Else
                 MessageBox.Show(PI_KoumokuID & "は定義されていません")
         End Select

@@ -521,10 +521,10 @@ Partial Module JokenPersistence
                 O_CellDef.cellType = enmCellType.Kousa
                 O_CellDef.cellWidth = 120
 
-            ' An empty ID yields a spacer column headed by a full-width space. It has no field
-            ' expression and keeps the Initialize defaults.
+            ' An empty ID yields a spacer column with an empty header, so GetData can remove
+            ' trailing blank columns. It has no field expression and keeps the Initialize defaults.
             Case ""
-                O_CellDef.JpnNm = "　"   '空欄設定
+                O_CellDef.JpnNm = ""   '空欄設定
             ' The unknown-ID message is modal and blocks until dismissed. No exception is raised,
             ' and the function still returns a definition.
             Case Else

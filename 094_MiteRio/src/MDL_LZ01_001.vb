@@ -2301,10 +2301,10 @@ Module MDL_LZ01_001
                 MakeCellDef.fieldNm = "LOT_FL"
                 MakeCellDef.cellWidth = 50
 
-            ' An empty ID is a placeholder column with no field. Its full-width space heading
-            ' keeps GetData from trimming it as empty.
+            ' An empty ID is a placeholder column with no field. Its empty heading lets GetData
+            ' remove it when it is a trailing blank column.
             Case ""
-                MakeCellDef.JpnNm = "　"
+                MakeCellDef.JpnNm = ""
 
             Case Else
                 ' An unknown ID shows a message and still returns a column with no field name.

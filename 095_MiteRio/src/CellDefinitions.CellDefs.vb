@@ -368,9 +368,9 @@ Partial Module CellDefinitions
 
 
             ' An empty item name gives a column with no field set beyond Initialize's defaults.
-            ' Its caption is a full-width space instead of the empty ID.
+            ' Its caption is empty, so GetData can remove trailing blank columns.
             Case "" ':DEF_SPC
-                udtWk.JpnNm = "　"
+                udtWk.JpnNm = ""
             ' An unknown name does not throw. A modal warning appears for every such call, then
             ' the definition is still returned with Initialize's defaults. ID and caption are the
             ' unknown name, so the caller gets a column either way.

@@ -432,7 +432,7 @@ Module ProcessingReportData
             Dim Index As Integer
             ' Trailing columns whose captions are empty on every line are dropped from the
             ' caller's layout before the query runs. Only a JpnNm that is exactly "" counts as
-            ' empty. The full-width space that MakeCellDef gives blank items does not.
+            ' empty, as MakeCellDef gives blank items.
             If PI_Joken.Hyoji_1.Count > 0 Then
                 Index = PI_Joken.Hyoji_1.Count - 1
                 Do
@@ -2652,9 +2652,9 @@ ERR_END:
                 MakeCellDef.cellWidth = 110
                 MakeCellDef.cellType = enmCellType.Kin
             Case ""
-                ' A blank item gets a full-width space caption, so it is not treated as an empty
-                ' column when trailing columns are trimmed.
-                MakeCellDef.JpnNm = "　"
+                ' A blank item gets an empty caption, so it is removed when trailing columns are
+                ' trimmed.
+                MakeCellDef.JpnNm = ""
 
             Case Else
                 MessageBox.Show(PI_KoumokuID & "は定義されていません")
