@@ -451,25 +451,25 @@ Module EstimateDetailReport
             strSQL.Append("WHERE " & MakeJokenSQL(PI_Joken))
             strSQL.AppendLine(" H.KAISYA_CD = '" & gstrKaiCd & "' ")
             strSQL.Append("ORDER BY ")
-            ' Key 1 must be set, because only keys other than key 1 get a comma in front. Unused
-            ' keys get blank column names, so the report layer treats them as absent.
+            ' Every key but the first one written gets a comma in front. Unused keys get blank
+            ' column names, so the report layer treats them as absent.
             For L1x As Integer = 1 To 3
                 If m_curJoken.Key(L1x) = "" Then
                     m_curJoken.ColNm_Key(L1x) = ""
                     m_curJoken.ColNm_KeyRm(L1x) = ""
                 Else
                     '最初を除いてカンマ区切り追加
-                    If L1x <> 1 Then strSQL.Append(", ")
+                    If Not strSQL.ToString.EndsWith("ORDER BY ") Then strSQL.Append(", ")
                     strSQL.Append(sortDefList(L1x - 1).Sort_SQL & " ASC ")
                     m_curJoken.ColNm_Key(L1x) = sortDefList(L1x - 1).KeyCd_FieldNm.Trim
                     m_curJoken.ColNm_KeyRm(L1x) = sortDefList(L1x - 1).KeyNm_FieldNm.Trim
                     m_curJoken.ColNm_KeyIsDate(L1x) = sortDefList(L1x - 1).isDate
                 End If
             Next
-            ' This line starts with a comma, so at least one key must already be in the ORDER BY.
             ' Within equal keys, MDATA_NO and LINE_NO keep the lines of one estimate together and
             ' in line order.
-            strSQL.AppendLine(", H.MDATA_NO ASC, B.LINE_NO ASC ")
+            If Not strSQL.ToString.EndsWith("ORDER BY ") Then strSQL.Append(", ")
+            strSQL.AppendLine("H.MDATA_NO ASC, B.LINE_NO ASC ")
             '----------------------------------------------------------------------------
 
             If gcnnMain.ExecuteAdapter(strSQL.ToString, PO_ds, "") < 0 Then

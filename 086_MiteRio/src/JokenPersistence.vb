@@ -227,14 +227,14 @@ Partial Module JokenPersistence
             '===================================================
             sbSQL.Append("ORDER BY ")
             ' SetSortDef adds exactly one entry per key slot, in order, so Key(i) matches
-            ' sortList(i - 1). Only key 1 is written without a leading comma.
+            ' sortList(i - 1). Only the first key written has no leading comma.
             For i As Integer = 1 To 3 'キー項目数は３項目まで
                 If MDL_LU06_Main.m_curJoken.Key(i) = "" Then
                     ' Clearing the column names stops the report from grouping by an earlier key.
                     MDL_LU06_Main.m_curJoken.ColNm_Key(i) = ""
                     MDL_LU06_Main.m_curJoken.ColNm_KeyRm(i) = ""
                 Else
-                    If i <> 1 Then
+                    If Not sbSQL.ToString.EndsWith("ORDER BY ") Then
                         sbSQL.Append(", ")
                     End If
                     ' Sorting always uses Sort_SQL, the code column, even when the key's name is
@@ -248,7 +248,10 @@ Partial Module JokenPersistence
             Next
             ' Ties on the chosen keys are broken by record number and line number, so the order
             ' stays stable.
-            sbSQL.AppendLine(", JH.JDATA_NO ASC, JB.LINE_NO ASC ")
+            If Not sbSQL.ToString.EndsWith("ORDER BY ") Then
+                sbSQL.Append(", ")
+            End If
+            sbSQL.AppendLine("JH.JDATA_NO ASC, JB.LINE_NO ASC ")
 
             '===================================================
             'SQL実行

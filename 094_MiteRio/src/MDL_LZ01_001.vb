@@ -499,15 +499,14 @@ Module MDL_LZ01_001
             'Order By
             sbSql.Append("ORDER BY ")
             ' Key(0) is not used; the sort keys are Key(1) to Key(3). A comma is written before
-            ' every key except the first, so Key(1) is expected to be set; the first sort combo
-            ' offers no empty entry.
+            ' every key except the first one written.
             For i As Integer = 1 To 3
                 If m_curJoken.Key(i) = "" Then
                     m_curJoken.ColNm_Key(i) = ""
                     m_curJoken.ColNm_KeyRm(i) = ""
                     Continue For
                 End If
-                If i <> 1 Then
+                If Not sbSql.ToString.EndsWith("ORDER BY ") Then
                     sbSql.Append(", ")
                 End If
                 ' Each case both orders the SQL and records which result columns hold the key's
@@ -563,7 +562,10 @@ Module MDL_LZ01_001
                 End Select
             Next
             '   固有の条件
-            sbSql.AppendLine(", H_DATA_NO ASC, LINE_NO ASC ")
+            If Not sbSql.ToString.EndsWith("ORDER BY ") Then
+                sbSql.Append(", ")
+            End If
+            sbSql.AppendLine("H_DATA_NO ASC, LINE_NO ASC ")
 
             ' ExecuteAdapter returns a negative value on failure.
             If gcnnMain.ExecuteAdapter(sbSql.ToString, PO_ds, "") < 0 Then
