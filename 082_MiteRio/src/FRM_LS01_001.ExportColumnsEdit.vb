@@ -630,7 +630,7 @@ Partial Public Class FRM_LS01_001
         '定尺長さ
         cInfo = New FK12.gtypExpCol
         cInfo.JpnColNm = "定尺長さ"
-        cInfo.SqlColNm = "HN.SUNPOU_4 "
+        cInfo.SqlColNm = "HN.SUNPOU_4 AS TEIJYAKU "
         cInfo.SaveColNm = "TEIJYAKU"
         cInfo.XlsDataType = FK12.enmExpExcelFormat.xlGeneral
         ' The standard length comes from the product master (HN), not from the order line. It uses

@@ -75,7 +75,7 @@ Partial Public Class SalesDetailForm
 
         Col = New FK12.gtypExpCol
         Col.JpnColNm = "請求先略名"
-        Col.SqlColNm = "TK2.TOKSK_RM "
+        Col.SqlColNm = "TK2.TOKSK_RM AS SEQSK_RM "
         ' TK2 reads the same TOKSK_RM column that TK reads for 得意先略名. Only the alias and the
         ' SaveColNm SEQSK_RM differ.
         Col.SaveColNm = "SEQSK_RM"
@@ -716,7 +716,7 @@ Partial Public Class SalesDetailForm
         Col.JpnColNm = "定尺長さ"
         ' This reads SUNPOU_4 from HN, while 長さ above reads SUNPOU_4 from the detail line UB.
         ' The SaveColNm TEIJYAKU is what separates the two in the saved names.
-        Col.SqlColNm = "HN.SUNPOU_4 "
+        Col.SqlColNm = "HN.SUNPOU_4 AS TEIJYAKU "
         Col.SaveColNm = "TEIJYAKU"
         Col.XlsDataType = FK12.enmExpExcelFormat.xlGeneral
         Col.FormatStr = gstrFmtSunpouSyosuDisp

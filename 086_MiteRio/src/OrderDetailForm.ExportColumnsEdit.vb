@@ -54,7 +54,7 @@ Partial Public Class OrderDetailForm
         ' The billing customer's short name is read from TK2, a second reference to the customer
         ' data, while TK holds the ordering customer. Swapping the two aliases would export the
         ' wrong party's names.
-        gtyp.SqlColNm = "TK2.TOKSK_RM "
+        gtyp.SqlColNm = "TK2.TOKSK_RM AS SEQSK_RM "
         gtyp.SaveColNm = "SEQSK_RM"
         gtyp.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(gtyp)
@@ -608,7 +608,7 @@ Partial Public Class OrderDetailForm
         ' 定尺長さ comes from the product master HN.SUNPOU_4, whereas 長さ comes from the line's
         ' JB.SUNPOU_4. The two measure different things, and SaveColNm TEIJYAKU keeps them apart
         ' in saved settings.
-        gtyp.SqlColNm = "HN.SUNPOU_4 "
+        gtyp.SqlColNm = "HN.SUNPOU_4 AS TEIJYAKU "
         gtyp.SaveColNm = "TEIJYAKU"
         gtyp.XlsDataType = enmExpExcelFormat.xlGeneral
         gtyp.FormatStr = gstrFmtSunpouSyosuDisp

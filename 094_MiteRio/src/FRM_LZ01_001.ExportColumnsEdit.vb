@@ -473,7 +473,7 @@ Partial Public Class FRM_LZ01_001
         gustLZ01_ColEdit.JpnColNm = "定尺長さ"
         ' This reads the product master's SUNPOU_4. It is saved as TEIJYAKU so its key stays
         ' distinct from the slip line length saved as SUNPOU_4.
-        gustLZ01_ColEdit.SqlColNm = "HN.SUNPOU_4 "
+        gustLZ01_ColEdit.SqlColNm = "HN.SUNPOU_4 AS TEIJYAKU "
         gustLZ01_ColEdit.SaveColNm = "TEIJYAKU"
         gustLZ01_ColEdit.XlsDataType = enmExpExcelFormat.xlGeneral
         gustLZ01_ColEdit.FormatStr = gstrFmtSunpouSyosuDisp
