@@ -56,7 +56,7 @@ Partial Public Class FRM_LS01_001
         ' IsNull keeps the code visible when the looked-up name is NULL. In SQL Server, string +
         ' NULL yields NULL, so without it the whole combined value would be NULL. The later
         ' code-and-name columns that wrap their name in IsNull rely on the same rule.
-        uNewCol.SqlColNm = "(SK.SIRSK_BNR_CD + ' '  + IsNull(SKB.SIRSK_BNR_NM, '')) AS SIRSK_BNR_CD_NM "
+        uNewCol.SqlColNm = "(SK.SIRSK_BNR_CD + ' '  + IsNull(SKB.SIRSK_BNR_NM, '')) AS SIRSK_BNR_CD_RM "
         uNewCol.SaveColNm = "SIRSK_BNR_CD_RM"
         uNewCol.XlsDataType = FK12.enmExpExcelFormat.xlText
         FK12.gusrFK12_ColPivt.Add(uNewCol)
@@ -488,7 +488,7 @@ Partial Public Class FRM_LS01_001
         '定尺長さ-----------------------------------------
         uNewCol = New FK12.gtypExpCol
         uNewCol.JpnColNm = "定尺長さ"
-        uNewCol.SqlColNm = "HN.SUNPOU_4 "
+        uNewCol.SqlColNm = "HN.SUNPOU_4 AS TEIJYAKU "
         ' This reads SUNPOU_4 from HN, not HB, so it can differ from 長さ above even though the
         ' source column name is the same. The separate SaveColNm TEIJYAKU keeps the two apart.
         uNewCol.SaveColNm = "TEIJYAKU"

@@ -57,7 +57,7 @@ Partial Public Class SalesDetailForm
             ' IsNull turns a missing classification name into '', so the code still appears when
             ' no master row matches. Without it, '+' concatenation would make the whole value
             ' NULL.
-            exp.SqlColNm = "(TK.TOKSK_BNR_CD + ' '  + IsNull(TKB.TOKSK_BNR_NM, '')) AS TOKSK_BNR_CD_NM "
+            exp.SqlColNm = "(TK.TOKSK_BNR_CD + ' '  + IsNull(TKB.TOKSK_BNR_NM, '')) AS TOKSK_BNR_CD_RM "
             exp.SaveColNm = "TOKSK_BNR_CD_RM"
             exp.XlsDataType = enmExpExcelFormat.xlText
             .Add(exp)

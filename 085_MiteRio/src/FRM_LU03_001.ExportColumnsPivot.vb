@@ -66,7 +66,7 @@ Partial Public Class FRM_LU03_001
 		'６．得意先分類
 		mtypCol = New FK12.gtypExpCol With { _
 			.JpnColNm = "得意先分類コード・得意先分類略名", _
-			.SqlColNm = "(TK.TOKSK_BNR_CD + ' '  + IsNull(TKB.TOKSK_BNR_NM, '')) AS TOKSK_BNR_CD_NM ", _
+			.SqlColNm = "(TK.TOKSK_BNR_CD + ' '  + IsNull(TKB.TOKSK_BNR_NM, '')) AS TOKSK_BNR_CD_RM ", _
 			.SaveColNm = "TOKSK_BNR_CD_RM", _
 			.XlsDataType = FK12.enmExpExcelFormat.xlText _
 			}
@@ -459,7 +459,7 @@ Partial Public Class FRM_LU03_001
 		'定尺
 		mtypCol = New FK12.gtypExpCol With { _
 			.JpnColNm = "定尺長さ", _
-			.SqlColNm = "HN.SUNPOU_4 ", _
+			.SqlColNm = "HN.SUNPOU_4 AS TEIJYAKU ", _
 			.SaveColNm = "TEIJYAKU", _
 			.XlsDataType = FK12.enmExpExcelFormat.xlGeneral, _
 			.FormatStr = FK01.gstrFmtSunpouSyosuDisp, _

@@ -377,7 +377,7 @@ Partial Public Class FRM_LZ01_001
         '定尺長さ
         typCol = New FK12.gtypExpCol
         typCol.JpnColNm = "定尺長さ"
-        typCol.SqlColNm = "HN.SUNPOU_4 "
+        typCol.SqlColNm = "HN.SUNPOU_4 AS TEIJYAKU "
         typCol.SaveColNm = "TEIJYAKU"
         typCol.XlsDataType = FK12.enmExpExcelFormat.xlGeneral
         typCol.FormatStr = FK01.gstrFmtSunpouSyosuDisp
