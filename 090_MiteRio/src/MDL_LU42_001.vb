@@ -114,6 +114,7 @@ Partial Module MDL_LU42_001
 
                 ' All keys of this number are removed before rewriting, so a key no longer written
                 ' does not survive an overwrite.
+                Sql.Length = 0
                 Sql.AppendLine("DELETE FROM C15_UNYO WHERE ")
                 Sql.AppendLine(" UNYO_KEY LIKE '" & GetPrefix(PI_JokenNo) & "%' AND ")
                 Sql.AppendLine(" PG_ID = 'LU42' AND ")
