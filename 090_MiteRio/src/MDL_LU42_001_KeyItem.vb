@@ -1010,7 +1010,7 @@ Partial Module MDL_LU42_001
                     Sql = Sql & " (CASE WHEN DN.ZAIK_FUGO <> 0 THEN B.JUR ELSE 0 END) AS JUR "
                 End If
         End Select
-        If PI_OutputNm <> "平均仕入員数単価" And PI_OutputNm <> "平均仕入重量単価" Then
+        If PI_OutputNm <> "粗利率" And PI_OutputNm <> "平均仕入員数単価" And PI_OutputNm <> "平均仕入重量単価" Then
             Sql = Sql & " AS " & "OUTPUT_" & PI_OutputIdx & " "
         End If
 
