@@ -341,6 +341,8 @@ Public Module FK12
                 PO_ErrMsg = "選択列の文字数が規定値を超えています"
                 Exit Function
             End If
+            ' The split below works on characters, so take the character count here.
+            vlen = StrSendJok.Length
 
             strSQL.Length = 0
             strSQL.Append("INSERT INTO C15_UNYO ")
