@@ -36,7 +36,7 @@ Public Module Fk06
             If gcnnMain.RunSql(strSql, 0) <> 0 Then
                 PO_ErrMsg = "ワークテーブルのクリアに失敗しました。" & vbCrLf & _
                             "（" & PI_TblNm & "）"
-                Exit Function
+                Return intRtn
             End If
 
             intRtn = 0
