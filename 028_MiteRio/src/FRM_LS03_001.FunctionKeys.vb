@@ -267,6 +267,7 @@ Partial Public Class FRM_LS03_001
                             Exit Do
                         End If
                     Case Else
+                        PO_ErrMsg = ""
                         Exit Try
                 End Select
             Loop

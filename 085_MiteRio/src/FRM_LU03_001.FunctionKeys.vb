@@ -167,6 +167,7 @@ Partial Public Class FRM_LU03_001
                             If iCnt > 50 Then Exit Do
                         Case Else
                             'エラー
+                            strErrMsg = ""
                             Exit Sub
                     End Select
                 Loop

@@ -383,6 +383,7 @@ Partial Public Class FRM_LU54_001
                     ' Any other result is an error that ReadPgHandle has already reported, so stop
                     ' waiting.
                     Case Else
+                        MSG = ""
                         Exit Sub
                 End Select
             End While
