@@ -41,15 +41,13 @@ Partial Public Class FRM_LZ01_001
 			If (Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", stTmp) = 0) _
 			And (stTmp <> "") Then
 				' The saved state is the numeric value of FormWindowState, written at close with
-				' CInt, and CStr of the enum gives that same digit string. Only a value other than
-				' Maximized or Normal reaches Case Else and reapplies the saved bounds.
+				' CInt, and CStr of the enum gives that same digit string. Any value other than
+				' Maximized reaches Case Else and reapplies the saved bounds.
 				Select Case stTmp
 					Case CStr(Windows.Forms.FormWindowState.Maximized)		'最大化
 
 						Me.WindowState = FormWindowState.Maximized		'Form_Loadに進む
-					Case CStr(Windows.Forms.FormWindowState.Normal)		'標準
-						'↓Form_Loadに進む
-					Case Else							'サイズ復元
+					Case Else							'標準・最小化：サイズ復元
 						'最後に開いていたサイズで起動
 						If (Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", stTmp) = 0) _
 						And (stTmp <> "") Then Me.Width = CInt(stTmp)
@@ -85,8 +83,9 @@ Partial Public Class FRM_LZ01_001
 			Me.spdMain.Dock = DockStyle.Fill
 
 			' SetSpdDefine shows its own message. This method's sMsg stays empty on that path, so
-			' the Finally block shows nothing more and DialogResult is left unchanged.
+			' the Finally block shows nothing more and DialogResult is set to Abort here.
 			If SetSpdDefine() <> 0 Then
+				Me.DialogResult = Windows.Forms.DialogResult.Abort
 				Exit Sub
 			End If
 			'連携先の権限取得
@@ -203,12 +202,12 @@ Partial Public Class FRM_LZ01_001
 
 		'終了時の状態を保存
 		Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CInt(Me.WindowState))
-		' The bounds are written in every window state, but they are read back only when the saved
-		' state reaches Case Else in the constructor.
-		Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", Me.Width)
-		Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", Me.Height)
-		Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", Me.Top)
-		Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", Me.Left)
+		' The normal-state bounds are written in every window state, but they are read back only
+		' when the saved state reaches Case Else in the constructor.
+		Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", Me.RestoreBounds.Width)
+		Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", Me.RestoreBounds.Height)
+		Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", Me.RestoreBounds.Top)
+		Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", Me.RestoreBounds.Left)
 		' "1" and "0" match the check in the constructor, where anything but "0" means checked.
 		If Me.chkPreview.Checked Then
 			Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", "1")
