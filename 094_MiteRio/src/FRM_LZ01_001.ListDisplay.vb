@@ -620,6 +620,7 @@ Partial Public Class FRM_LZ01_001
                         End If
 
                     Case Else
+                        strMsg = ""
                         Exit Sub
                 End Select
 
