@@ -401,6 +401,7 @@ Partial Public Class FRM_LU03_001
             Try
                 If Not frmF12 Is Nothing Then
                     frmF12.Close()
+                    frmF12.Dispose()
                     frmF12 = Nothing
                 End If
             Catch ex As Exception

@@ -410,6 +410,7 @@ Partial Public Class OrderDetailForm
             Try
                 If Not frmF12 Is Nothing Then
                     frmF12.Close()
+                    frmF12.Dispose()
                     frmF12 = Nothing
                 End If
             Catch ex As Exception

@@ -132,7 +132,7 @@ ExitProc:
             End Try
 
             Try
-                If Not PL_FrmJoken Is Nothing Then PL_FrmJoken.Close() : PL_FrmJoken = Nothing
+                If Not PL_FrmJoken Is Nothing Then PL_FrmJoken.Close() : PL_FrmJoken.Dispose() : PL_FrmJoken = Nothing
             Catch ex As Exception
 
             End Try
@@ -449,8 +449,8 @@ ExitProc:
                     '-----------------------------
                     'キーブレイクした場合
                     If Not ((m_preKey(1) = m_curKey(1)) And _
-                            ((Not m_curJoken.ColNm_Key(2) = "") And (m_preKey(2) = m_curKey(2))) And _
-                            ((Not m_curJoken.ColNm_Key(3) = "") And (m_preKey(3) = m_curKey(3)))) Then
+                            ((m_curJoken.ColNm_Key(2) = "") Or (m_preKey(2) = m_curKey(2))) And _
+                            ((m_curJoken.ColNm_Key(3) = "") Or (m_preKey(3) = m_curKey(3)))) Then
 
                         'ブレイクしたレベルの判定
                         If m_preKey(1) = m_curKey(1) And _
