@@ -91,7 +91,7 @@ Partial Public Class FRM_LZ01_001
         ' Follows the same 714/712 branching as the warehouse code above. The name comes from
         ' SO_MEI for detail-level 714 rows and from SO_SYU otherwise. A missing name becomes a
         ' single space, while a non-712 detail row under 714 gives an empty string.
-        gustLZ01_ColEdit.SqlColNm = "CASE NH.DENKU_CD WHEN '714' THEN CASE NB.DENKU_CD WHEN '712' THEN ISNULL(SO_MEI.SOUKO_RM,' ') ELSE '' END ELSE ISNULL(SO_SYU.SOUKO_RM,' ') END AS NYUSOUKO_RM "
+        gustLZ01_ColEdit.SqlColNm = "CASE NH.DENKU_CD WHEN '714' THEN CASE NB.DENKU_CD WHEN '712' THEN ISNULL(SO_MEI.SOUKO_RM,' ') ELSE '' END ELSE ISNULL(SO_SYU.SOUKO_RM,' ') END AS SYUSOUKO_RM "
         gustLZ01_ColEdit.SaveColNm = "SYUSOUKO_RM"
         gustLZ01_ColEdit.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(gustLZ01_ColEdit)
@@ -111,7 +111,7 @@ Partial Public Class FRM_LZ01_001
         gustLZ01_ColEdit.JpnColNm = "入庫倉庫略名"
         ' Name lookup for the receiving side. SO_MEI is used for 714 detail rows and SO_NYU
         ' otherwise, with the same single space fallback as the issue side.
-        gustLZ01_ColEdit.SqlColNm = "CASE NH.DENKU_CD WHEN '714' THEN CASE NB.DENKU_CD WHEN '711' THEN ISNULL(SO_MEI.SOUKO_RM,' ') ELSE '' END ELSE ISNULL(SO_NYU.SOUKO_RM,' ') END AS NYUSOUKO_CD "
+        gustLZ01_ColEdit.SqlColNm = "CASE NH.DENKU_CD WHEN '714' THEN CASE NB.DENKU_CD WHEN '711' THEN ISNULL(SO_MEI.SOUKO_RM,' ') ELSE '' END ELSE ISNULL(SO_NYU.SOUKO_RM,' ') END AS NYUSOUKO_RM "
         gustLZ01_ColEdit.SaveColNm = "NYUSOUKO_RM"
         gustLZ01_ColEdit.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(gustLZ01_ColEdit)
