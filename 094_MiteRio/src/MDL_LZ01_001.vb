@@ -547,15 +547,15 @@ Module MDL_LZ01_001
                         sbSql.Append("HN.HIN_KM ASC ")
                         PI_Joken.ColNm_Key(i) = "HIN_KM"
                         PI_Joken.ColNm_KeyRm(i) = "HIN_KM"
-                    Case "商品分類１"
+                    Case "商品分類１", gstrHIN_BNR1
                         sbSql.Append("HN.HIN_BNR_CD1 ASC ")
                         PI_Joken.ColNm_Key(i) = "HIN_BNR_CD1"
                         PI_Joken.ColNm_KeyRm(i) = "HIN_BNR_NM1"
-                    Case "商品分類２"
+                    Case "商品分類２", gstrHIN_BNR2
                         sbSql.Append("HN.HIN_BNR_CD2 ASC ")
                         PI_Joken.ColNm_Key(i) = "HIN_BNR_CD2"
                         PI_Joken.ColNm_KeyRm(i) = "HIN_BNR_NM2"
-                    Case "商品分類３"
+                    Case "商品分類３", gstrHIN_BNR3
                         sbSql.Append("HN.HIN_BNR_CD3 ASC ")
                         PI_Joken.ColNm_Key(i) = "HIN_BNR_CD3"
                         PI_Joken.ColNm_KeyRm(i) = "HIN_BNR_NM3"
@@ -824,6 +824,10 @@ Module MDL_LZ01_001
             sbSql.AppendLine("HN.HIN_BNR_CD6 = '" & SqlStr(PI_Joken.HinBnrCd6) & "' AND ")
         End If
 
+        If PI_Joken.HinSyuCd <> "" Then
+            sbSql.AppendLine("NB.HIN_SYU_CD = '" & SqlStr(PI_Joken.HinSyuCd) & "' AND ")
+        End If
+
         If PI_Joken.HiJyu <> "" Then
             sbSql.AppendLine("KS.HIJYU <= '" & SqlStr(PI_Joken.HiJyu) & "' AND ")
         End If
@@ -1007,6 +1011,8 @@ Module MDL_LZ01_001
             key = PI_Joken.Key(i)
 
             Select Case key
+                Case ""
+                    ' An unused key must not match a class title that is set to empty.
                 Case "出庫倉庫"
                     ' On a 714 header only a 712 detail line has an issue warehouse. The CASE has
                     ' no ELSE, so other lines give NULL, which ISNULL turns into ' '.
@@ -1036,13 +1042,13 @@ Module MDL_LZ01_001
                 Case "商品カナ名"
                     keyCd = "IsNull(HN.HIN_KM, ' ')"
                     keyNm = ""
-                Case "商品分類１"
+                Case "商品分類１", gstrHIN_BNR1
                     keyCd = "IsNull(HN.HIN_BNR_CD1, ' ')"
                     keyNm = "IsNull(HNB1.HIN_BNR_NM, ' ')"
-                Case "商品分類２"
+                Case "商品分類２", gstrHIN_BNR2
                     keyCd = "IsNull(HN.HIN_BNR_CD2, ' ')"
                     keyNm = "IsNull(HNB2.HIN_BNR_NM, ' ')"
-                Case "商品分類３"
+                Case "商品分類３", gstrHIN_BNR3
                     keyCd = "IsNull(HN.HIN_BNR_CD3, ' ')"
                     keyNm = "IsNull(HNB3.HIN_BNR_NM, ' ')"
                 Case Else
