@@ -71,10 +71,10 @@ Partial Module CellDefinitions
         End If
 
         If Trim(PI_Joken.DenNoFr) <> "" Then
-            sbRet.AppendLine("H.DATA_NO >= " & PI_Joken.DenNoFr & " AND ")
+            sbRet.AppendLine("H.DATA_NO >= " & ToSqlNumber(PI_Joken.DenNoFr) & " AND ")
         End If
         If Trim(PI_Joken.DenNoTo) <> "" Then
-            sbRet.AppendLine("H.DATA_NO <= " & PI_Joken.DenNoTo & " AND ")
+            sbRet.AppendLine("H.DATA_NO <= " & ToSqlNumber(PI_Joken.DenNoTo) & " AND ")
         End If
 
         If Trim(PI_Joken.JyuNoFr) <> "" Then
@@ -97,19 +97,19 @@ Partial Module CellDefinitions
         ' 2014.07.16 INS End
 
         If PI_Joken.Hd_Sunpou_1 <> "" Then
-            sbRet.AppendLine("H.SUNPOU_1 = '" & PI_Joken.Hd_Sunpou_1 & "' AND ")
+            sbRet.AppendLine("H.SUNPOU_1 = '" & Com06.Com06_ForSql(PI_Joken.Hd_Sunpou_1, False) & "' AND ")
         End If
 
         If PI_Joken.Hd_Sunpou_2 <> "" Then
-            sbRet.AppendLine("H.SUNPOU_2 = '" & PI_Joken.Hd_Sunpou_2 & "' AND ")
+            sbRet.AppendLine("H.SUNPOU_2 = '" & Com06.Com06_ForSql(PI_Joken.Hd_Sunpou_2, False) & "' AND ")
         End If
 
         If PI_Joken.Hd_Sunpou_3 <> "" Then
-            sbRet.AppendLine("H.SUNPOU_3 = '" & PI_Joken.Hd_Sunpou_3 & "' AND ")
+            sbRet.AppendLine("H.SUNPOU_3 = '" & Com06.Com06_ForSql(PI_Joken.Hd_Sunpou_3, False) & "' AND ")
         End If
 
         If PI_Joken.Hd_Sunpou_4 <> "" Then
-            sbRet.AppendLine("H.SUNPOU_4 = '" & PI_Joken.Hd_Sunpou_4 & "' AND ")
+            sbRet.AppendLine("H.SUNPOU_4 = '" & Com06.Com06_ForSql(PI_Joken.Hd_Sunpou_4, False) & "' AND ")
         End If
 
         '事業所コード
@@ -139,35 +139,35 @@ Partial Module CellDefinitions
         End If
 
         If PI_Joken.Hd_InsuFr <> "" Then
-            sbRet.AppendLine("H.INSU >= " & PI_Joken.Hd_InsuFr & " AND ")
+            sbRet.AppendLine("H.INSU >= " & ToSqlNumber(PI_Joken.Hd_InsuFr) & " AND ")
         End If
         If PI_Joken.Hd_InsuTo <> "" Then
-            sbRet.AppendLine("H.INSU <= " & PI_Joken.Hd_InsuTo & " AND ")
+            sbRet.AppendLine("H.INSU <= " & ToSqlNumber(PI_Joken.Hd_InsuTo) & " AND ")
         End If
         If PI_Joken.Hd_JurFr <> "" Then
-            sbRet.AppendLine("H.JUR >= " & PI_Joken.Hd_JurFr & " AND ")
+            sbRet.AppendLine("H.JUR >= " & ToSqlNumber(PI_Joken.Hd_JurFr) & " AND ")
         End If
         If PI_Joken.Hd_JurTo <> "" Then
-            sbRet.AppendLine("H.JUR <= " & PI_Joken.Hd_JurTo & " AND ")
+            sbRet.AppendLine("H.JUR <= " & ToSqlNumber(PI_Joken.Hd_JurTo) & " AND ")
         End If
         If PI_Joken.Hd_InsuTankaFr <> "" Then
-            sbRet.AppendLine("H.SUR_TANKA >= " & PI_Joken.Hd_InsuTankaFr & " AND ")
+            sbRet.AppendLine("H.SUR_TANKA >= " & ToSqlNumber(PI_Joken.Hd_InsuTankaFr) & " AND ")
         End If
         If PI_Joken.Hd_InsuTankaTo <> "" Then
-            sbRet.AppendLine("H.SUR_TANKA <= " & PI_Joken.Hd_InsuTankaTo & " AND ")
+            sbRet.AppendLine("H.SUR_TANKA <= " & ToSqlNumber(PI_Joken.Hd_InsuTankaTo) & " AND ")
         End If
         If PI_Joken.Hd_JurTankaFr <> "" Then
-            sbRet.AppendLine("H.JUR_TANKA >= " & PI_Joken.Hd_JurTankaFr & " AND ")
+            sbRet.AppendLine("H.JUR_TANKA >= " & ToSqlNumber(PI_Joken.Hd_JurTankaFr) & " AND ")
         End If
         If PI_Joken.Hd_JurTankaTo <> "" Then
-            sbRet.AppendLine("H.JUR_TANKA <= " & PI_Joken.Hd_JurTankaTo & " AND ")
+            sbRet.AppendLine("H.JUR_TANKA <= " & ToSqlNumber(PI_Joken.Hd_JurTankaTo) & " AND ")
         End If
         '金額
         If PI_Joken.Hd_KinFr <> "" Then
-            sbRet.AppendLine("H.KIN >= " & PI_Joken.Hd_KinFr & " AND ")
+            sbRet.AppendLine("H.KIN >= " & ToSqlNumber(PI_Joken.Hd_KinFr) & " AND ")
         End If
         If PI_Joken.Hd_KinTo <> "" Then
-            sbRet.AppendLine("H.KIN <= " & PI_Joken.Hd_KinTo & " AND ")
+            sbRet.AppendLine("H.KIN <= " & ToSqlNumber(PI_Joken.Hd_KinTo) & " AND ")
         End If
 
         If PI_Joken.InpmanCd <> "" Then
@@ -204,43 +204,43 @@ Partial Module CellDefinitions
                 sbRet.AppendLine("B.K_SOUKO_CD = '" & PI_Joken.K_SoukoCd & "' AND ")
             End If
             If PI_Joken.K_Sunpou_1 <> "" Then
-                sbRet.AppendLine("B.K_SUNPOU_1 = '" & PI_Joken.K_Sunpou_1 & "' AND ")
+                sbRet.AppendLine("B.K_SUNPOU_1 = '" & Com06.Com06_ForSql(PI_Joken.K_Sunpou_1, False) & "' AND ")
             End If
             If PI_Joken.K_Sunpou_2 <> "" Then
-                sbRet.AppendLine("B.K_SUNPOU_2 = '" & PI_Joken.K_Sunpou_2 & "' AND ")
+                sbRet.AppendLine("B.K_SUNPOU_2 = '" & Com06.Com06_ForSql(PI_Joken.K_Sunpou_2, False) & "' AND ")
             End If
             If PI_Joken.K_Sunpou_3 <> "" Then
-                sbRet.AppendLine("B.K_SUNPOU_3 = '" & PI_Joken.K_Sunpou_3 & "' AND ")
+                sbRet.AppendLine("B.K_SUNPOU_3 = '" & Com06.Com06_ForSql(PI_Joken.K_Sunpou_3, False) & "' AND ")
             End If
             If PI_Joken.K_Sunpou_4 <> "" Then
-                sbRet.AppendLine("B.K_SUNPOU_4 = '" & PI_Joken.K_Sunpou_4 & "' AND ")
+                sbRet.AppendLine("B.K_SUNPOU_4 = '" & Com06.Com06_ForSql(PI_Joken.K_Sunpou_4, False) & "' AND ")
             End If
 
             If PI_Joken.K_InsuFr <> "" Then
-                sbRet.AppendLine("B.K_INSU >= " & PI_Joken.K_InsuFr & " AND ")
+                sbRet.AppendLine("B.K_INSU >= " & ToSqlNumber(PI_Joken.K_InsuFr) & " AND ")
             End If
             If PI_Joken.K_InsuTo <> "" Then
-                sbRet.AppendLine("B.K_INSU <= " & PI_Joken.K_InsuTo & " AND ")
+                sbRet.AppendLine("B.K_INSU <= " & ToSqlNumber(PI_Joken.K_InsuTo) & " AND ")
             End If
             If PI_Joken.K_JurFr <> "" Then
-                sbRet.AppendLine("B.K_JUR >= " & PI_Joken.K_JurFr & " AND ")
+                sbRet.AppendLine("B.K_JUR >= " & ToSqlNumber(PI_Joken.K_JurFr) & " AND ")
             End If
             If PI_Joken.K_JurTo <> "" Then
-                sbRet.AppendLine("B.K_JUR <= " & PI_Joken.K_JurTo & " AND ")
+                sbRet.AppendLine("B.K_JUR <= " & ToSqlNumber(PI_Joken.K_JurTo) & " AND ")
             End If
             ' 単価
             If PI_Joken.K_TankaFr <> "" Then
-                sbRet.AppendLine("B.K_TANKA >= " & PI_Joken.K_TankaFr & " AND ")
+                sbRet.AppendLine("B.K_TANKA >= " & ToSqlNumber(PI_Joken.K_TankaFr) & " AND ")
             End If
             If PI_Joken.K_TankaTo <> "" Then
-                sbRet.AppendLine("B.K_TANKA <= " & PI_Joken.K_TankaTo & " AND ")
+                sbRet.AppendLine("B.K_TANKA <= " & ToSqlNumber(PI_Joken.K_TankaTo) & " AND ")
             End If
             ' 金額
             If PI_Joken.K_KinFr <> "" Then
-                sbRet.AppendLine("B.K_KIN >= " & PI_Joken.K_KinFr & " AND ")
+                sbRet.AppendLine("B.K_KIN >= " & ToSqlNumber(PI_Joken.K_KinFr) & " AND ")
             End If
             If PI_Joken.K_KinTo <> "" Then
-                sbRet.AppendLine("B.K_KIN <= " & PI_Joken.K_KinTo & " AND ")
+                sbRet.AppendLine("B.K_KIN <= " & ToSqlNumber(PI_Joken.K_KinTo) & " AND ")
             End If
 
             '倉庫コード
@@ -248,42 +248,42 @@ Partial Module CellDefinitions
                 sbRet.AppendLine("B.Z_SOUKO_CD = '" & PI_Joken.Z_SoukoCd & "' AND ")
             End If
             If PI_Joken.Z_Sunpou_1 <> "" Then
-                sbRet.AppendLine("B.Z_SUNPOU_1 = '" & PI_Joken.Z_Sunpou_1 & "' AND ")
+                sbRet.AppendLine("B.Z_SUNPOU_1 = '" & Com06.Com06_ForSql(PI_Joken.Z_Sunpou_1, False) & "' AND ")
             End If
             If PI_Joken.Z_Sunpou_2 <> "" Then
-                sbRet.AppendLine("B.Z_SUNPOU_2 = '" & PI_Joken.Z_Sunpou_2 & "' AND ")
+                sbRet.AppendLine("B.Z_SUNPOU_2 = '" & Com06.Com06_ForSql(PI_Joken.Z_Sunpou_2, False) & "' AND ")
             End If
             If PI_Joken.Z_Sunpou_3 <> "" Then
-                sbRet.AppendLine("B.Z_SUNPOU_3 = '" & PI_Joken.Z_Sunpou_3 & "' AND ")
+                sbRet.AppendLine("B.Z_SUNPOU_3 = '" & Com06.Com06_ForSql(PI_Joken.Z_Sunpou_3, False) & "' AND ")
             End If
             If PI_Joken.Z_Sunpou_4 <> "" Then
-                sbRet.AppendLine("B.Z_SUNPOU_4 = '" & PI_Joken.Z_Sunpou_4 & "' AND ")
+                sbRet.AppendLine("B.Z_SUNPOU_4 = '" & Com06.Com06_ForSql(PI_Joken.Z_Sunpou_4, False) & "' AND ")
             End If
             If PI_Joken.Z_InsuFr <> "" Then
-                sbRet.AppendLine("B.Z_INSU >= " & PI_Joken.Z_InsuFr & " AND ")
+                sbRet.AppendLine("B.Z_INSU >= " & ToSqlNumber(PI_Joken.Z_InsuFr) & " AND ")
             End If
             If PI_Joken.Z_InsuTo <> "" Then
-                sbRet.AppendLine("B.Z_INSU <= " & PI_Joken.Z_InsuTo & " AND ")
+                sbRet.AppendLine("B.Z_INSU <= " & ToSqlNumber(PI_Joken.Z_InsuTo) & " AND ")
             End If
             If PI_Joken.Z_JurFr <> "" Then
-                sbRet.AppendLine("B.Z_JUR >= " & PI_Joken.Z_JurFr & " AND ")
+                sbRet.AppendLine("B.Z_JUR >= " & ToSqlNumber(PI_Joken.Z_JurFr) & " AND ")
             End If
             If PI_Joken.Z_JurTo <> "" Then
-                sbRet.AppendLine("B.Z_JUR <= " & PI_Joken.Z_JurTo & " AND ")
+                sbRet.AppendLine("B.Z_JUR <= " & ToSqlNumber(PI_Joken.Z_JurTo) & " AND ")
             End If
             ' 単価
             If PI_Joken.Z_TankaFr <> "" Then
-                sbRet.AppendLine("B.Z_TANKA >= " & PI_Joken.Z_TankaFr & " AND ")
+                sbRet.AppendLine("B.Z_TANKA >= " & ToSqlNumber(PI_Joken.Z_TankaFr) & " AND ")
             End If
             If PI_Joken.Z_TankaTo <> "" Then
-                sbRet.AppendLine("B.Z_TANKA <= " & PI_Joken.Z_TankaTo & " AND ")
+                sbRet.AppendLine("B.Z_TANKA <= " & ToSqlNumber(PI_Joken.Z_TankaTo) & " AND ")
             End If
             ' 金額
             If PI_Joken.Z_KinFr <> "" Then
-                sbRet.AppendLine("B.Z_KIN >= " & PI_Joken.Z_KinFr & " AND ")
+                sbRet.AppendLine("B.Z_KIN >= " & ToSqlNumber(PI_Joken.Z_KinFr) & " AND ")
             End If
             If PI_Joken.Z_KinTo <> "" Then
-                sbRet.AppendLine("B.Z_KIN <= " & PI_Joken.Z_KinTo & " AND ")
+                sbRet.AppendLine("B.Z_KIN <= " & ToSqlNumber(PI_Joken.Z_KinTo) & " AND ")
             End If
 
             '倉庫コード
@@ -291,42 +291,42 @@ Partial Module CellDefinitions
                 sbRet.AppendLine("B.N_SOUKO_CD = '" & PI_Joken.N_SoukoCd & "' AND ")
             End If
             If PI_Joken.N_Sunpou_1 <> "" Then
-                sbRet.AppendLine("B.N_SUNPOU_1 = '" & PI_Joken.N_Sunpou_1 & "' AND ")
+                sbRet.AppendLine("B.N_SUNPOU_1 = '" & Com06.Com06_ForSql(PI_Joken.N_Sunpou_1, False) & "' AND ")
             End If
             If PI_Joken.N_Sunpou_2 <> "" Then
-                sbRet.AppendLine("B.N_SUNPOU_2 = '" & PI_Joken.N_Sunpou_2 & "' AND ")
+                sbRet.AppendLine("B.N_SUNPOU_2 = '" & Com06.Com06_ForSql(PI_Joken.N_Sunpou_2, False) & "' AND ")
             End If
             If PI_Joken.N_Sunpou_3 <> "" Then
-                sbRet.AppendLine("B.N_SUNPOU_3 = '" & PI_Joken.N_Sunpou_3 & "' AND ")
+                sbRet.AppendLine("B.N_SUNPOU_3 = '" & Com06.Com06_ForSql(PI_Joken.N_Sunpou_3, False) & "' AND ")
             End If
             If PI_Joken.N_Sunpou_4 <> "" Then
-                sbRet.AppendLine("B.N_SUNPOU_4 = '" & PI_Joken.N_Sunpou_4 & "' AND ")
+                sbRet.AppendLine("B.N_SUNPOU_4 = '" & Com06.Com06_ForSql(PI_Joken.N_Sunpou_4, False) & "' AND ")
             End If
             If PI_Joken.N_InsuFr <> "" Then
-                sbRet.AppendLine("B.N_INSU >= " & PI_Joken.N_InsuFr & " AND ")
+                sbRet.AppendLine("B.N_INSU >= " & ToSqlNumber(PI_Joken.N_InsuFr) & " AND ")
             End If
             If PI_Joken.N_InsuTo <> "" Then
-                sbRet.AppendLine("B.N_INSU <= " & PI_Joken.N_InsuTo & " AND ")
+                sbRet.AppendLine("B.N_INSU <= " & ToSqlNumber(PI_Joken.N_InsuTo) & " AND ")
             End If
             If PI_Joken.N_JurFr <> "" Then
-                sbRet.AppendLine("B.N_JUR >= " & PI_Joken.N_JurFr & " AND ")
+                sbRet.AppendLine("B.N_JUR >= " & ToSqlNumber(PI_Joken.N_JurFr) & " AND ")
             End If
             If PI_Joken.N_JurTo <> "" Then
-                sbRet.AppendLine("B.N_JUR <= " & PI_Joken.N_JurTo & " AND ")
+                sbRet.AppendLine("B.N_JUR <= " & ToSqlNumber(PI_Joken.N_JurTo) & " AND ")
             End If
             ' 単価
             If PI_Joken.N_TankaFr <> "" Then
-                sbRet.AppendLine("B.N_TANKA >= " & PI_Joken.N_TankaFr & " AND ")
+                sbRet.AppendLine("B.N_TANKA >= " & ToSqlNumber(PI_Joken.N_TankaFr) & " AND ")
             End If
             If PI_Joken.N_TankaTo <> "" Then
-                sbRet.AppendLine("B.N_TANKA <= " & PI_Joken.N_TankaTo & " AND ")
+                sbRet.AppendLine("B.N_TANKA <= " & ToSqlNumber(PI_Joken.N_TankaTo) & " AND ")
             End If
             ' 金額
             If PI_Joken.N_KinFr <> "" Then
-                sbRet.AppendLine("B.N_KIN >= " & PI_Joken.N_KinFr & " AND ")
+                sbRet.AppendLine("B.N_KIN >= " & ToSqlNumber(PI_Joken.N_KinFr) & " AND ")
             End If
             If PI_Joken.N_KinTo <> "" Then
-                sbRet.AppendLine("B.N_KIN <= " & PI_Joken.N_KinTo & " AND ")
+                sbRet.AppendLine("B.N_KIN <= " & ToSqlNumber(PI_Joken.N_KinTo) & " AND ")
             End If
 
             '仕入先コード
@@ -398,6 +398,14 @@ Partial Module CellDefinitions
 
         Return sbRet.ToString()
 
+    End Function
+
+    Private Function ToSqlNumber(ByVal PI_Val As String) As String
+        Dim dVal As Decimal
+        If Not Decimal.TryParse(Trim(PI_Val), System.Globalization.NumberStyles.Number, System.Globalization.CultureInfo.InvariantCulture, dVal) Then
+            Throw New ArgumentException("数値ではありません。")
+        End If
+        Return dVal.ToString(System.Globalization.CultureInfo.InvariantCulture)
     End Function
 
 End Module
