@@ -157,7 +157,7 @@ Partial Module CellDefinitions
             columns_VAL.Add(Hyoji_3)
 
             columns_KEY.Add(strKey & "Hyoji_4")
-            columns_NM.Add("表示項目２行目")
+            columns_NM.Add("表示項目４行目")
             Dim Hyoji_4 As String = ""
             For i As Integer = 0 To PI_Joken.Hyoji_4.Count - 1
                 Hyoji_4 = Hyoji_4 + PI_Joken.Hyoji_4(i).ID & ","
