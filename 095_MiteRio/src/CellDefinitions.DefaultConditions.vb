@@ -323,8 +323,8 @@ Partial Module CellDefinitions
                     PO_Joken.JokenNm = "構成品合計表"
                     PO_Joken.DesignSheetNm = "生産合計表"
 
-                    PO_Joken.PageRowCount = 58
-                    PO_Joken.DataStartLine = 10
+                    PO_Joken.PageRowCount = 57
+                    PO_Joken.DataStartLine = 8
 
                     PO_Joken.Key(1) = "明細商品"
                     PO_Joken.Key(2) = "開始日"        '第２キー
