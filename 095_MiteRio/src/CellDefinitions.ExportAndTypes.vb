@@ -68,10 +68,10 @@ Partial Module CellDefinitions
                               " K_SO.SOUKO_CD = B.K_SOUKO_CD " & _
                               "AND K_SO.KAISYA_CD = '" & strKaiCd & "' ")
             strSql.AppendLine("LEFT JOIN M50_SOUKO AS Z_SO ON " & _
-                              " Z_SO.SOUKO_CD = B.K_SOUKO_CD " & _
+                              " Z_SO.SOUKO_CD = B.Z_SOUKO_CD " & _
                               "AND Z_SO.KAISYA_CD = '" & strKaiCd & "' ")
             strSql.AppendLine("LEFT JOIN M50_SOUKO AS N_SO ON " & _
-                              " N_SO.SOUKO_CD = B.K_SOUKO_CD " & _
+                              " N_SO.SOUKO_CD = B.N_SOUKO_CD " & _
                               "AND N_SO.KAISYA_CD = '" & strKaiCd & "' ")
             strSql.AppendLine("LEFT JOIN M62_HIN_SYU AS HNS ON " & _
                               " HNS.HIN_SYU_CD = B.HIN_SYU_CD " & _
@@ -80,10 +80,10 @@ Partial Module CellDefinitions
                               " SO_K.SOUKO_CD = B.K_SOUKO_CD " & _
                               "AND SO_K.KAISYA_CD = B.KAISYA_CD ")
             strSql.AppendLine("LEFT JOIN M50_SOUKO AS SO_Z ON " & _
-                              " SO_Z.SOUKO_CD = B.K_SOUKO_CD " & _
+                              " SO_Z.SOUKO_CD = B.Z_SOUKO_CD " & _
                               "AND SO_Z.KAISYA_CD = B.KAISYA_CD ")
             strSql.AppendLine("LEFT JOIN M50_SOUKO AS SO_N ON " & _
-                              " SO_N.SOUKO_CD = B.K_SOUKO_CD " & _
+                              " SO_N.SOUKO_CD = B.N_SOUKO_CD " & _
                               "AND SO_N.KAISYA_CD = B.KAISYA_CD ")
             strSql.AppendLine("LEFT JOIN M42_SIRSK AS SK ON " & _
                                " SK.SIRSK_CD = B.SIRSK_CD " & _

@@ -30,12 +30,12 @@ Partial Module CellDefinitions
         If PI_Joken.GokeiType <> enmGokeiType.Kansei Then
             strSQL.AppendLine("LEFT JOIN M52_HIN AS HN ON  HN.HIN_CD = B.HIN_CD AND HN.KAISYA_CD = '" & strKaiCd & "' ")
             strSQL.AppendLine("LEFT JOIN M50_SOUKO AS K_SO ON  K_SO.SOUKO_CD = B.K_SOUKO_CD AND K_SO.KAISYA_CD = '" & strKaiCd & "' ")
-            strSQL.AppendLine("LEFT JOIN M50_SOUKO AS Z_SO ON  Z_SO.SOUKO_CD = B.K_SOUKO_CD AND Z_SO.KAISYA_CD = '" & strKaiCd & "' ")
-            strSQL.AppendLine("LEFT JOIN M50_SOUKO AS N_SO ON  N_SO.SOUKO_CD = B.K_SOUKO_CD AND N_SO.KAISYA_CD = '" & strKaiCd & "' ")
+            strSQL.AppendLine("LEFT JOIN M50_SOUKO AS Z_SO ON  Z_SO.SOUKO_CD = B.Z_SOUKO_CD AND Z_SO.KAISYA_CD = '" & strKaiCd & "' ")
+            strSQL.AppendLine("LEFT JOIN M50_SOUKO AS N_SO ON  N_SO.SOUKO_CD = B.N_SOUKO_CD AND N_SO.KAISYA_CD = '" & strKaiCd & "' ")
             strSQL.AppendLine("LEFT JOIN M62_HIN_SYU AS HNS ON  HNS.HIN_SYU_CD = B.HIN_SYU_CD AND HNS.KAISYA_CD = B.KAISYA_CD ")
             strSQL.AppendLine("LEFT JOIN M50_SOUKO AS SO_K ON  SO_K.SOUKO_CD = B.K_SOUKO_CD AND SO_K.KAISYA_CD = B.KAISYA_CD ")
-            strSQL.AppendLine("LEFT JOIN M50_SOUKO AS SO_Z ON  SO_Z.SOUKO_CD = B.K_SOUKO_CD AND SO_Z.KAISYA_CD = B.KAISYA_CD ")
-            strSQL.AppendLine("LEFT JOIN M50_SOUKO AS SO_N ON  SO_N.SOUKO_CD = B.K_SOUKO_CD AND SO_N.KAISYA_CD = B.KAISYA_CD ")
+            strSQL.AppendLine("LEFT JOIN M50_SOUKO AS SO_Z ON  SO_Z.SOUKO_CD = B.Z_SOUKO_CD AND SO_Z.KAISYA_CD = B.KAISYA_CD ")
+            strSQL.AppendLine("LEFT JOIN M50_SOUKO AS SO_N ON  SO_N.SOUKO_CD = B.N_SOUKO_CD AND SO_N.KAISYA_CD = B.KAISYA_CD ")
             strSQL.AppendLine("LEFT JOIN M42_SIRSK AS SK ON  SK.SIRSK_CD = B.SIRSK_CD AND SK.KAISYA_CD = B.KAISYA_CD ")
         End If
 
