@@ -180,6 +180,7 @@ Partial Module CellDefinitions
 
             '並び順の編集
             StrSQL.Append("ORDER BY ")
+            Dim iOrdLen As Integer = StrSQL.Length
             For i = 1 To 3
                 If PI_Joken.Key(i) = "" Then
                     ' ColNm_Key is the dataset column holding the sort code and ColNm_KeyRm the
@@ -188,7 +189,7 @@ Partial Module CellDefinitions
                     PI_Joken.ColNm_Key(i) = ""
                     PI_Joken.ColNm_KeyRm(i) = ""
                 Else
-                    If i <> 1 Then
+                    If StrSQL.Length > iOrdLen Then
                         StrSQL.Append(", ")
                     End If
                     Select Case PI_Joken.Key(i)
@@ -282,7 +283,10 @@ Partial Module CellDefinitions
 
             ' Data number and line number are the final tie-breakers, so the detail lines of one
             ' record stay together in line order under equal sort keys.
-            StrSQL.AppendLine(", H.DATA_NO ASC, B.LINE_NO ASC ")
+            If StrSQL.Length > iOrdLen Then
+                StrSQL.Append(", ")
+            End If
+            StrSQL.AppendLine("H.DATA_NO ASC, B.LINE_NO ASC ")
 
             If FK01.gcnnMain.ExecuteAdapter(StrSQL.ToString(), PO_ds, "") < 0 Then
                 '失敗した場合
