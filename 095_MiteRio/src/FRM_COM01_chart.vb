@@ -91,7 +91,7 @@ Public Class FRM_COM01_chart
                     .Series(m_chrtColTitle_Y(intCnt)).XValueMember = m_dt.Columns(m_chrtColNm_X).ColumnName
                     .Series(m_chrtColTitle_Y(intCnt)).YValueMembers = m_dt.Columns(m_chrtColNm_Y(intCnt)).ColumnName
                     .ChartAreas(0).AxisX.Interval = 1
-                    .ChartAreas(0).AxisY.LabelStyle.Format = "#,##'"
+                    .ChartAreas(0).AxisY.LabelStyle.Format = "#,##0"
                     .Series(m_chrtColTitle_Y(intCnt)).MarkerStyle = MarkerStyle.None
                     .Series(m_chrtColTitle_Y(intCnt)).Color = m_chrtColor(intCnt)
                 Next
