@@ -144,7 +144,7 @@ Partial Public Class ProductionDetailForm
         '完成品単位重量
         Col = New FK12.gtypExpCol
         Col.JpnColNm = "完成品単位重量"
-        Col.SqlColNm = "H.TANI_JUR "
+        Col.SqlColNm = "H.TANI_JUR AS HD_TANI_JUR "
         Col.SaveColNm = "HD_TANI_JUR"
         Col.XlsDataType = FK12.enmExpExcelFormat.xlGeneral
         Col.FormatStr = FK01.gstrFmtTaniJurSyosuDisp
