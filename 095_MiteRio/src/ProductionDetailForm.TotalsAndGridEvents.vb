@@ -286,11 +286,11 @@ Partial Public Class ProductionDetailForm
                 .DenYmdTo = Trim(Me.txtDenYmdTo.Text)
                 '予定年月日（Fr-To）
                 .YoteiYmdFr = Trim(Me.txtYoteiYmdFr.Text)
-                .YoteiYmdTo = Trim(Me.txtDenYmdTo.Text)
+                .YoteiYmdTo = Trim(Me.txtYoteiYmdTo.Text)
 
                 '製造開始年月日（Fr-To）
                 .StartYmdFr = Trim(Me.txtStartYmdFr.Text)
-                .StartYmdTo = Trim(Me.txtStartYmdFr.Text)
+                .StartYmdTo = Trim(Me.txtStartYmdTo.Text)
                 '製造完了年月日（Fr-To）
                 .EndYmdFr = Trim(Me.txtFinishFr.Text)
                 .EndYmdTo = Trim(Me.txtFinishTo.Text)
@@ -538,6 +538,7 @@ Partial Public Class ProductionDetailForm
                             Exit Do
                         End If
                     Else        'エラー
+                        strMsg = ""
                         Exit Sub
                     End If
 
