@@ -55,7 +55,7 @@ Partial Public Class ProductionDetailForm
                 .DenYmdFr = Trim(txtDenYmdFr.Text)                         '伝票日付
                 .DenYmdTo = Trim(txtDenYmdTo.Text)
                 .YoteiYmdFr = Trim(txtYoteiYmdFr.Text)                     '生産予定日
-                .YoteiYmdTo = Trim(txtDenYmdTo.Text)
+                .YoteiYmdTo = Trim(txtYoteiYmdTo.Text)
                 .StartYmdFr = Trim(txtStartYmdFr.Text)                     '実績日
                 .StartYmdTo = Trim(txtStartYmdTo.Text)
                 .EndYmdFr = Trim(txtFinishFr.Text)                         '完了日
