@@ -196,6 +196,25 @@ Partial Public Class ProductionDetailForm
 
                 .Cell("**作成日").Value = Now.ToString("yyyy/MM/dd", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "作成"  'フッダー
 
+                Select Case m_curJoken.GokeiType
+                    Case CellDefinitions.enmGokeiType.Kansei
+                        .Cell("**員数タイトル").Value = "完成員数"
+                        .Cell("**重量タイトル").Value = "完成重量"
+                        .Cell("**金額タイトル").Value = "完成金額"
+                    Case CellDefinitions.enmGokeiType.Kousei
+                        .Cell("**員数タイトル").Value = "構成員数"
+                        .Cell("**重量タイトル").Value = "構成重量"
+                        .Cell("**金額タイトル").Value = "構成金額"
+                    Case CellDefinitions.enmGokeiType.Zairyo
+                        .Cell("**員数タイトル").Value = "材料員数"
+                        .Cell("**重量タイトル").Value = "材料重量"
+                        .Cell("**金額タイトル").Value = "材料金額"
+                    Case CellDefinitions.enmGokeiType.Nyuko
+                        .Cell("**員数タイトル").Value = "入庫員数"
+                        .Cell("**重量タイトル").Value = "入庫重量"
+                        .Cell("**金額タイトル").Value = "入庫金額"
+                End Select
+
                 ' Row offsets restart below the header on the new page.
                 m_xlsOutRowCount = 0
 
