@@ -434,6 +434,7 @@ Partial Public Class ProductionDetailForm
         usrExpCol.SqlColNm = "B.LOT_RENBAN "
         usrExpCol.SaveColNm = "LOT_RENBAN"
         usrExpCol.XlsDataType = enmExpExcelFormat.xlText
+        gusrFK12_ColEdit.Add(usrExpCol)
 
 
         usrExpCol = New gtypExpCol
