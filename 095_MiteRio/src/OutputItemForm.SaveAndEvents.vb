@@ -16,6 +16,10 @@ Partial Public Class OutputItemForm
         Dim lstJokenNm As List(Of String)
         Dim strNowJokenNm As String
         Dim intJokenNo As Integer
+        Dim strPrevNm As String = Nothing
+        Dim blnPrevUwagaki As Boolean = False
+        Dim blnPrevSakujo As Boolean = False
+        Dim blnSaved As Boolean = False
 
         Try
             '条件名一覧（登録済み）の取得
@@ -75,6 +79,9 @@ Partial Public Class OutputItemForm
             Me.Cursor = Cursors.WaitCursor
 
             '条件名に反映
+            strPrevNm = cboJoken.SelectedItem.Text
+            blnPrevUwagaki = btnHozonUwagaki.Enabled
+            blnPrevSakujo = btnHozonSakujo.Enabled
             cboJoken.Items.Clear()
             ' The combo box is reduced to the new name alone and selected before SetSyosaiJoken
             ' copies the screen into m_curJoken.
@@ -93,6 +100,7 @@ Partial Public Class OutputItemForm
 
             'DB書き込み
             intErrFl = UpdateJokenDB(strNowJokenNm, m_curJoken, strErrMsg)
+            blnSaved = (intErrFl >= 0)
 
         Catch ex As Exception
             ' Frame 0 of a new StackTrace is this method, so the message names the class and
@@ -100,6 +108,14 @@ Partial Public Class OutputItemForm
             Dim st As StackFrame = New StackTrace().GetFrame(0)
             strErrMsg = ex.Message & vbCrLf & vbCrLf & st.GetMethod.ReflectedType.ToString() & vbCrLf & st.GetMethod.Name
         Finally
+            If strPrevNm IsNot Nothing AndAlso blnSaved = False Then
+                cboJoken.Items.Clear()
+                cboJoken.AddList(strPrevNm, "")
+                cboJoken.SelectedIndex = 0
+                btnHozonUwagaki.Enabled = blnPrevUwagaki
+                btnHozonSakujo.Enabled = blnPrevSakujo
+            End If
+
             Me.Enabled = True
             Me.Cursor = Cursors.Default
             If strErrMsg <> "" Then
@@ -791,6 +807,7 @@ Partial Public Class OutputItemForm
 
         frm = New FRM_LZ61_003
 
+        Using frm
         If frm.ShowDialog() = Windows.Forms.DialogResult.OK Then
             shtSpd = Me.spdOutputItem.ActiveSheet
             ' The Tag holds the item ID and the Text holds only its display name. An empty ID
@@ -807,6 +824,7 @@ Partial Public Class OutputItemForm
             ' Any column change makes the saved print widths stale, so they are cleared.
             Call ClearIniWidth()
         End If
+        End Using
 
     End Sub
 

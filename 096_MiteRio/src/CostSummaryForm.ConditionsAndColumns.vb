@@ -24,6 +24,10 @@ Partial Public Class CostSummaryForm
     Private Sub btnHozonNamae_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHozonNamae.Click
 
         Dim strMsg As String = ""
+        Dim sPrevNm As String = Nothing
+        Dim bPrevUwagaki As Boolean = False
+        Dim bPrevSakujo As Boolean = False
+        Dim bSaved As Boolean = False
         Try
 
             Dim s As New List(Of String)
@@ -82,6 +86,9 @@ Partial Public Class CostSummaryForm
             Me.Cursor = Cursors.WaitCursor
 
             'コンボに動的追加する
+            sPrevNm = cboJoken.SelectedItem.Text
+            bPrevUwagaki = btnHozonUwagaki.Enabled
+            bPrevSakujo = btnHozonSakujo.Enabled
             cboJoken.Items.Clear()
             cboJoken.AddList(sJokenNm, "")
             cboJoken.SelectedIndex = 0
@@ -95,6 +102,7 @@ Partial Public Class CostSummaryForm
 
             'DB更新処理
             r = UpdateJokenDB(sJokenNm, m_curJoken, strMsg)
+            bSaved = (r >= 0)
 
         Catch ex As Exception
             ' Frame 0 of a new StackTrace is this method, so the message names this class and
@@ -104,6 +112,14 @@ Partial Public Class CostSummaryForm
                      sf.GetMethod.ReflectedType.ToString & vbCrLf & _
                      sf.GetMethod.Name
         Finally
+            If sPrevNm IsNot Nothing AndAlso bSaved = False Then
+                cboJoken.Items.Clear()
+                cboJoken.AddList(sPrevNm, "")
+                cboJoken.SelectedIndex = 0
+                btnHozonUwagaki.Enabled = bPrevUwagaki
+                btnHozonSakujo.Enabled = bPrevSakujo
+            End If
+
             Me.Enabled = True
             Me.Cursor = Cursors.Default
 
@@ -428,7 +444,7 @@ Partial Public Class CostSummaryForm
 
     Private Sub btnSelectOutput_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelectOutput.Click
 
-        Dim D_frm As FRM_LZ65_003 = New FRM_LZ65_003
+        Using D_frm As FRM_LZ65_003 = New FRM_LZ65_003
         If D_frm.ShowDialog() = DialogResult.OK Then
             With spdOutputItem.ActiveSheet
                 ' Tag holds the item ID and Text its display name. An empty ID clears the cell
@@ -446,6 +462,7 @@ Partial Public Class CostSummaryForm
                 ClearIniWidth()
             End With
         End If
+        End Using
 
     End Sub
 
