@@ -121,7 +121,7 @@ Partial Public Class ProductionDetailForm
             Catch ex As Exception
             End Try
             Try
-                If frmExpCond IsNot Nothing Then frmExpCond.Close() : frmExpCond = Nothing
+                If frmExpCond IsNot Nothing Then frmExpCond.Close() : frmExpCond.Dispose() : frmExpCond = Nothing
             Catch ex As Exception
             End Try
 

@@ -517,6 +517,7 @@ Partial Public Class ProductionDetailForm
                 strMsg = "プログラムの起動に失敗しました。" & vbCrLf & strMsg
 
             Else
+                objProcess.Dispose()
 
                 Dim intCnt As Integer = 0
 

@@ -200,10 +200,12 @@ Partial Public Class ProcessingDetailForm
 
             ''' 起動
 
-            If Process.Start(m_exePath_MacInp, strValue) Is Nothing Then
+            Dim proc As Process = Process.Start(m_exePath_MacInp, strValue)
+            If proc Is Nothing Then
                 msg = "プログラムの起動に失敗しました。" + vbCrLf + msg
                 Exit Sub
             End If
+            proc.Dispose()
 
             '待ち
             Dim loopCnt As Integer = 0
@@ -229,6 +231,7 @@ Partial Public Class ProcessingDetailForm
                         Exit Do
 
                     Case Else
+                        msg = ""    ''ReadPgHandle側で表示済み
                         Exit Do
                 End Select
             Loop
@@ -501,6 +504,7 @@ Partial Public Class ProcessingDetailForm
                 ' an early exit or an exception.
                 If frmProg IsNot Nothing Then       ''Ｆ９子画面が生きていれば閉じる(通常はもう閉じている）
                     frmProg.Close()
+                    frmProg.Dispose()
                     frmProg = Nothing
                 End If
             Catch ex As Exception
