@@ -446,7 +446,8 @@ Module ProcessingReportData
                     Else
                         Exit Do
                     End If
-                Loop
+                    Index = Index - 1
+                Loop While Index >= 0
             End If
 
             strSQL.AppendLine("SELECT  ")
@@ -753,7 +754,8 @@ STT_END:
                     Else
                         Exit Do
                     End If
-                Loop
+                    Index = Index - 1
+                Loop While Index >= 0
             End If
 
             strSQL.AppendLine("SELECT  ")
@@ -1270,6 +1272,9 @@ ERR_END:
             strKey = PI_Joken.Key(ii)
 
             Select Case strKey
+                Case ""
+                    ' An empty key stays a constant level, even where a class caption below is
+                    ' empty too.
                 Case "加工先"
                     strKeyField = "HD.SIRSK_CD"
                     strKeyFieldNm = "IsNull(M42.SIRSK_RM, '')"
@@ -1291,13 +1296,13 @@ ERR_END:
                 Case "商品カナ名"
                     strKeyField = "IsNull(M52.HIN_KM, ' ')"
                     strKeyFieldNm = ""
-                Case "商品分類１"
+                Case gstrHIN_BNR1
                     strKeyField = "IsNull(M52.HIN_BNR_CD1, ' ')"
                     strKeyFieldNm = "IsNull(M51_1.HIN_BNR_NM, ' ')"
-                Case "商品分類２"
+                Case gstrHIN_BNR2
                     strKeyField = "IsNull(M52.HIN_BNR_CD2, ' ')"
                     strKeyFieldNm = "IsNull(M51_2.HIN_BNR_NM, ' ')"
-                Case "商品分類３"
+                Case gstrHIN_BNR3
                     strKeyField = "IsNull(M52.HIN_BNR_CD3, ' ')"
                     strKeyFieldNm = "IsNull(M51_3.HIN_BNR_NM, ' ')"
                 ' A key not listed here, including an empty one, projects a constant '' for that
