@@ -932,9 +932,8 @@ Public Class Ctl_GcCdBox
                 m_Nm1 = Trim(usrTekiyou.TEKI_NM1)
                 m_Nm2 = Trim(usrTekiyou.TEKI_NM2)
             Case CdBoxMstType.Koza
-                ' Koza is checked with FK02Siyokbn.SiyoAll whatever orgSiyoFlg holds. ShowSansyo
-                ' passes m_SiyoFlg for the same master.
-                nRec = FK02_Search_Koza(Me.Text, False, FK02.FK02Siyokbn.SiyoAll)
+                ' Koza is checked with m_SiyoFlg, the same filter ShowSansyo passes for this master.
+                nRec = FK02_Search_Koza(Me.Text, False, m_SiyoFlg)
                 usrKoza = gusrFK02_Koza
 
                 If (nRec <> 15 Or m_InvalidCdClear) AndAlso (Me.Text.Trim <> usrKoza.KOZA_CD.Trim) Then

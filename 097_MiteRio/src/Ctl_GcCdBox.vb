@@ -637,7 +637,7 @@ Public Class Ctl_GcCdBox
                     Me.m_Nm2 = Trim(.TEKI_NM2)
                 End With
             Case CdBoxMstType.Koza             '口座
-                ret = FK02.FK02_Search_Koza(Me.Text, False, FK02Siyokbn.SiyoAll)
+                ret = FK02.FK02_Search_Koza(Me.Text, False, Me.m_SiyoFlg)
                 Me.usrKoza = FK02.gusrFK02_Koza
                 With Me.usrKoza
                     If ret <> 15 Or m_InvalidCdClear = True Then
@@ -999,6 +999,7 @@ Public Class Ctl_GcCdBox
                     Case CdBoxMstType.Unsou             '運送会社
                         ret = FK02.FK02_Search_Unsou(Me.Text, True, Me.m_SiyoFlg)
                         If ret = 0 Then
+                            SelectFlg = True
                             usrUnsou = FK02.gusrFK02_Unsou
                             With usrUnsou
                                 If Me.Text <> .UNSOU_CD Then
