@@ -310,6 +310,9 @@ Partial Public Module FK01
             'プログラム、担当者コードから権限を取得
             If gstrPgID <> "" And gstrInpMan <> "" Then
                 IntRet = FK01_GetKengen(gstrPgID, gstrInpMan, glngKyokaKbn, PO_ErrMsg)
+                If IntRet <> 0 Then
+                    Return IntResult
+                End If
             End If
             'プログラム起動チェック
             If PI_ParamCheck = True Then
