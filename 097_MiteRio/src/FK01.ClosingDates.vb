@@ -214,6 +214,8 @@ Partial Module FK01
                                     .ToString("yyyyMM", DateTimeFormatInfo.InvariantInfo) & Right$(strKessanYmd, 2)
             End If
 
+            PO_MonSimYmd = FK01_ClipMonthEnd(PO_MonSimYmd)
+
             FK01_CalcMonSimYmd = 0
 
         Catch ex As Exception
@@ -221,6 +223,16 @@ Partial Module FK01
         End Try
     End Function
 
+
+    Private Function FK01_ClipMonthEnd(ByVal PI_Ymd As String) As String
+        ' Day 99 (month end) stays as it is: the closing dates are kept in that form (C02_HANB_NDO).
+        If Right$(PI_Ymd, 2) = "99" Then Return PI_Ymd
+        Dim lastDD As Integer = Date.DaysInMonth(CInt(Left$(PI_Ymd, 4)), CInt(Mid$(PI_Ymd, 5, 2)))
+        If CInt(Right$(PI_Ymd, 2)) > lastDD Then
+            Return Left$(PI_Ymd, 6) & lastDD.ToString("00", CultureInfo.InvariantCulture)
+        End If
+        Return PI_Ymd
+    End Function
 
     ''' <summary>
     ''' 伝票日付より締年月日を得る
@@ -309,7 +321,7 @@ Partial Module FK01
                         ' No closing day fits this month, so the first closing day of the next
                         ' month is used. Example: day "25" with "10","20","" gives 20250510.
                         PO_SimeYmd = strYM & "/" & PI_SimeDD(1)
-                        PO_SimeYmd = Com06_ToDate(PO_SimeYmd, Com06.DATESTR_TYPE.YMD).AddMonths(1) _
+                        PO_SimeYmd = Com06_ToDate(PO_SimeYmd, Com06.DATESTR_TYPE.SLASH_YMD).AddMonths(1) _
                                         .ToString("yyyyMMdd", DateTimeFormatInfo.InvariantInfo)
                         lngSimeDD = 1
                     End If
