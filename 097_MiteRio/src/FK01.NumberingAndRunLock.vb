@@ -464,6 +464,7 @@ Partial Public Module FK01
             ' reported as an update failure, the same as any non-lock error.
             If Not (typErrInfo = Com01Def.Com01Err.Ok And intCnt = 1) Then
                 If typErrInfo = Com01Def.Com01Err.LockErr Then
+                    lngRtn = -25
                     PO_ErrMsg = "ロックエラー"
                 Else
                     PO_ErrMsg = "採番管理子マスタの更新に失敗しました。"
