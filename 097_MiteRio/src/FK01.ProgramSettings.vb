@@ -77,10 +77,9 @@ Partial Public Module FK01
 
                 With objDs.Tables(0).Rows(intRow)
 
-                    ' Each item is tagged with the caller's PI_TanCd and PI_PgId, not the row's
-                    ' TAN_CD, so when PI_TanCd is empty every user's row comes back carrying an
-                    ' empty TAN_CD.
-                    pUnyo.SetItem(PI_TanCd, PI_PgId, .Item("UNYO_KEY"), .Item("KEY_NM"), .Item("UNYO_VAL"), .Item("HENKO_OK"), .Item("HYOJI_OK"), .Item("BIKOU_1"), .Item("BIKOU_2"), .Item("BIKOU_3"))
+                    ' Each item is tagged with the row's TAN_CD and the caller's PI_PgId, so rows
+                    ' of several users stay distinguishable when PI_TanCd is empty.
+                    pUnyo.SetItem(.Item("TAN_CD"), PI_PgId, .Item("UNYO_KEY"), .Item("KEY_NM"), .Item("UNYO_VAL"), .Item("HENKO_OK"), .Item("HYOJI_OK"), .Item("BIKOU_1"), .Item("BIKOU_2"), .Item("BIKOU_3"))
 
                     ' Results are appended; PO_Unyo is never cleared, so the caller must pass a
                     ' non-null list and empty it first if old entries are unwanted.
@@ -674,7 +673,8 @@ Partial Public Module FK01
                 ps.Arguments = "printui.dll,PrintUIEntry /y /n " & Chr(34) & PI_PrinterName.Replace(Chr(34), "") & Chr(34)
                 ' The process is started but not awaited, so 0 means rundll32 was launched, not
                 ' that the default printer has already changed.
-                Process.Start(ps)
+                Using objProc As Process = Process.Start(ps)
+                End Using
 
                 intRet = 0
                 Exit Try
