@@ -910,7 +910,7 @@ Public Module FK02
             ' company cannot match.
             rstrSQL += " SQ.TOKSK_CD = TK.SEQSK_CD AND SQ.KAISYA_CD = '" & FK01.gstrKaiCd & "' "
             rstrSQL += " LEFT JOIN M42_SIRSK AS SK ON "
-            rstrSQL += " SK.SIRSK_CD = SQ.SOUSAI_SIRSK_CD AND SK.KAISYA_CD = '" & FK01.gstrKaiCd & "' "
+            rstrSQL += " SK.SIRSK_CD = TK.SOUSAI_SIRSK_CD AND SK.KAISYA_CD = '" & FK01.gstrKaiCd & "' "
             ' Every condition appended below ends in AND. The company clause is always added last
             ' and closes the chain, so it must stay the final condition.
             rstrSQL += "WHERE"
@@ -1611,6 +1611,7 @@ Public Module FK02
                     .ADR1 = CStr(rdtsFK02List.Tables(0).Rows(0).Item("ADR1")).Trim()
                     .ADR2 = CStr(rdtsFK02List.Tables(0).Rows(0).Item("ADR2")).Trim()
                     .TELNO = CStr(rdtsFK02List.Tables(0).Rows(0).Item("TELNO")).Trim()
+                    .FAXNO = CStr(rdtsFK02List.Tables(0).Rows(0).Item("FAXNO")).Trim()
                     .JIGYOU_CD = CStr(rdtsFK02List.Tables(0).Rows(0).Item("JIGYOU_CD")).Trim()
                 End With
                 rdtsFK02List.Dispose()
