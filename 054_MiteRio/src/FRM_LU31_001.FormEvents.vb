@@ -332,11 +332,11 @@ Partial Public Class FRM_LU31_001
     Private Sub FRM_LU31_001_KeyDown(sender As Object, e As KeyEventArgs) Handles MyBase.KeyDown
 
         ' While a custom drop-down is open, Enter and F1 are left to that control.
-        If GetCustomControlIsDroppedDown(Me.ActiveControl) = False Then
+        If Me.ActiveControl Is Nothing OrElse GetCustomControlIsDroppedDown(Me.ActiveControl) = False Then
             If Me.Enabled = True Then
                 Select Case e.KeyCode
                     Case Keys.Enter
-                        Select Case Me.ActiveControl.Name
+                        Select Case If(Me.ActiveControl Is Nothing, "", Me.ActiveControl.Name)
                             Case "chkPreview"
                                 e.Handled = True
                                 ' Enter on the preview check box moves focus forward instead of

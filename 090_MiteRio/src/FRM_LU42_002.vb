@@ -267,7 +267,7 @@ Partial Public Class FRM_LU42_002
     Private Sub FRM_LU42_002_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         ' Keys are ignored while the focused control shows a dropdown, so Escape and F5 act on the
         ' open list instead of cancelling or confirming the dialog.
-        If Not GetCustomControlIsDroppedDown(Me.ActiveControl) AndAlso Me.Enabled Then
+        If (Me.ActiveControl Is Nothing OrElse Not GetCustomControlIsDroppedDown(Me.ActiveControl)) AndAlso Me.Enabled Then
             Select Case e.KeyCode
                 ' Enter is listed but not handled, so it is left to the focused control.
                 Case Keys.Enter

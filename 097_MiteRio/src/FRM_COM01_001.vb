@@ -69,7 +69,7 @@ Public Class FRM_COM01_001
     Protected Sub FRM_FK01_001_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         ' KeyPreview is set on the form, so this runs before the active control sees the key.
         Dim blnDroppedDown As Boolean = False
-        blnDroppedDown = GetCustomControlIsDroppedDown(Me.ActiveControl)
+        If Me.ActiveControl IsNot Nothing Then blnDroppedDown = GetCustomControlIsDroppedDown(Me.ActiveControl)
 
         ' While a drop-down is open, every key, Escape included, is left to that control.
         If Not blnDroppedDown Then
