@@ -565,9 +565,13 @@ Partial Public Class FRM_FK02_001
                     Case enmHinSort.Km
                         findedRows = m_ds.Tables(0).Select(strWhereResult, "HIN_KM ASC")
                     Case enmHinSort.BnrSunpou
-                        ' This path always sorts by HIN_BNR_CD1, whatever cboSortBnrSunpou
-                        ' selects, while the SQL path follows the combo.
-                        findedRows = m_ds.Tables(0).Select(strWhereResult, "HIN_BNR_CD1, SUNPOU_1, SUNPOU_2, SUNPOU_3, SUNPOU_4 ASC")
+                        ' This path follows cboSortBnrSunpou like the SQL path, falling back to
+                        ' HIN_BNR_CD1 when no category in range is selected.
+                        Dim strBnrCol As String = "HIN_BNR_CD1"
+                        If cboSortBnrSunpou.SelectedIndex >= 1 And cboSortBnrSunpou.SelectedIndex <= 5 Then
+                            strBnrCol = "HIN_BNR_CD" & (cboSortBnrSunpou.SelectedIndex + 1)
+                        End If
+                        findedRows = m_ds.Tables(0).Select(strWhereResult, strBnrCol & ", SUNPOU_1, SUNPOU_2, SUNPOU_3, SUNPOU_4 ASC")
                     Case Else
                         findedRows = m_ds.Tables(0).Select(strWhereResult, "HIN_CD ASC")
                 End Select
