@@ -413,6 +413,7 @@ Partial Class FRM_M21_001
         ' failure and "no data" exits.
         MakeExcel_Direct = -255
         sqlDataSet = Nothing
+        excelPkg = Nothing
 
         Try
 
@@ -568,6 +569,10 @@ Partial Class FRM_M21_001
             Dim sf As StackFrame = st.GetFrame(0) ' フレーム インデックスを指定して StackFrame を取得します。
             PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod.ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
         Finally
+            If excelPkg IsNot Nothing Then
+                excelPkg.Dispose()
+                excelPkg = Nothing
+            End If
             ' This releases the data set on the error and early-exit paths, where the success-path
             ' cleanup was skipped.
             If sqlDataSet IsNot Nothing Then
