@@ -309,6 +309,12 @@ Partial Public Class FRM_M21_001
                                     Exit Try
                                 End If
                             End With
+                        ElseIf TypeOf sender Is Ctl_GcColorNum Then
+                            With CType(sender, Ctl_GcColorNum)
+                                If Not (.SelectionStart = 0 And .SelectionLength = 0) Then
+                                    Exit Try
+                                End If
+                            End With
                         End If
                         e.Handled = True
                         Call HideEditor(True)
@@ -332,6 +338,12 @@ Partial Public Class FRM_M21_001
                                 ' Right leaves the cell only when the caret is after the last
                                 ' character with no selection. For example, with text "AB" the
                                 ' caret must be at 2.
+                                If Not (.SelectionStart = .Text.Length And .SelectionLength = 0) Then
+                                    Exit Try
+                                End If
+                            End With
+                        ElseIf TypeOf sender Is Ctl_GcColorNum Then
+                            With CType(sender, Ctl_GcColorNum)
                                 If Not (.SelectionStart = .Text.Length And .SelectionLength = 0) Then
                                     Exit Try
                                 End If
