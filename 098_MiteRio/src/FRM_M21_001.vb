@@ -275,10 +275,11 @@ Partial Public Class FRM_M21_001
         ' maximized ones, but Load does not read them back in that case.
         COM05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name,
                            "WindowState", CInt(WindowState))
+        Dim szSave As Size = If(Me.WindowState = FormWindowState.Minimized, Me.RestoreBounds.Size, Me.Size)
         COM05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name,
-                           "GamenWidth", CStr(Me.Width))
+                           "GamenWidth", CStr(szSave.Width))
         COM05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name,
-                           "GamenHeight", CStr(Me.Height))
+                           "GamenHeight", CStr(szSave.Height))
     End Sub
 #End Region
 
