@@ -140,8 +140,8 @@ Partial Public Class FRM_M32_001
                 ssData.Cells(PI_SpdRowNo, 74).Text = MstDef.GetValListNm(m_listTesuuryoFl, s.TESUURYO_FL)
                 ssData.Cells(PI_SpdRowNo, 75).Value = s.TEGATA_SITE
                 ssData.Cells(PI_SpdRowNo, 76).Text = s.KOZA_CD
-                ' Column 76 is written twice, so the cell ends up holding KOZA_NM.
-                ssData.Cells(PI_SpdRowNo, 76).Text = s.KOZA_NM
+                ' Column 77 holds the account name next to its code, as with the other code/name pairs.
+                ssData.Cells(PI_SpdRowNo, 77).Text = s.KOZA_NM
 
                 ssData.Cells(PI_SpdRowNo, 83).Text = s.IRAININ_NM.Trim()
 
