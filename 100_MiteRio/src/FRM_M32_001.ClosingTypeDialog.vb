@@ -61,7 +61,7 @@ Partial Public Class FRM_M32_001
                                                                   System.Drawing.ContentAlignment.MiddleLeft, _
                                                                   False, _
                                                                   True)))
-                    cboItiranCombo.Items(cboItiranCombo.Items.Count - 1).Tag = "0"
+                    cboItiranCombo.Items(0).Tag = "0"
                     cboItiranCombo.SelectedIndex = 0
                     ' Column 47 takes the combo's display text, so this must follow setting
                     ' SelectedIndex to 0.
