@@ -329,8 +329,9 @@ Partial Public Class FRM_M32_001
                 ' "その他" parent has no Tag and falls into Case Else.
                 Select Case m_mnudata.Text
                     Case "初期値設定(&D)"
-                        Dim frmchild As New FRM_M32_005
-                        frmchild.ShowDialog(Me)
+                        Using frmchild As New FRM_M32_005
+                            frmchild.ShowDialog(Me)
+                        End Using
                     Case Else
                 End Select
             End If

@@ -321,6 +321,7 @@ Partial Public Class FRM_M42_001
                         ' Opens the initial-value form modally, owned by this form.
                         With (New FRM_M42_005)
                             .ShowDialog(Me)
+                            .Dispose()
                         End With
 
                 End Select
