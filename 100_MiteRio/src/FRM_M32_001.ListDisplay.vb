@@ -106,6 +106,7 @@ Partial Public Class FRM_M32_001
             e.Result = -255
 
             '***** 検索条件設定 *****
+            Dim setJoken As New MethodInvoker(Sub()
             With m_clsToksk.m_Joken
                 .Initialize()   '初期化
 
@@ -137,6 +138,8 @@ Partial Public Class FRM_M32_001
                     End If
                 End If
             End With
+                                        End Sub)
+            If Me.InvokeRequired Then Me.Invoke(setJoken) Else setJoken()
 
             'データ取得
             If m_clsToksk.GetToksk(m_tokskData, strErrMsg) < 0 Then
