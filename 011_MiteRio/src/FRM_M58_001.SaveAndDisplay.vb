@@ -293,13 +293,14 @@ Partial Public Class FRM_M58_001
 
     Private Sub bgWorkerKousin_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bgWorkerKousin.DoWork
         Try
-            ' Preset so that any exception, which the empty Catch swallows, still reaches the
-            ' completed handler as cERR_EXCEPTION.
+            ' Preset as the failure result. An exception is passed on to the completed handler
+            ' through e.Error.
             e.Result = Com01Def.FUNCTION_UNDEF_ERR_CODE
             Dim lngRet As Integer = Com01Def.FUNCTION_UNDEF_ERR_CODE
             lngRet = CInt(Me.Invoke(New Func(Of Integer)(AddressOf Me.KousinExtraTnk)))
             e.Result = lngRet
         Catch ex As Exception
+            Throw
         Finally
         End Try
     End Sub
@@ -315,7 +316,10 @@ Partial Public Class FRM_M58_001
 
             ' KousinExtraTnk returns only cERR_EXCEPTION or cERR_NONE. A failed save leaves for
             ' the top screen, and a successful one resets the screen.
-            If CInt(e.Result) = Com01Def.FUNCTION_UNDEF_ERR_CODE Then
+            If e.Error IsNot Nothing Then
+                MessageBox.Show(e.Error.Message, "エキストラ単価登録", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Call FK01.FK01_FncToTopGamenEx(Me.Handle, strMSG)
+            ElseIf CInt(e.Result) = Com01Def.FUNCTION_UNDEF_ERR_CODE Then
                 '初期化時にエラーが発生した際にトップ画面へ戻す
                 Call FK01.FK01_FncToTopGamenEx(Me.Handle, strMSG)
             Else

@@ -1750,8 +1750,8 @@ btnF9.Enter, btnF10.Enter, btnF11.Enter, btnF12.Enter
     ''' </summary>
     Private Sub bgWorkerKousin_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bgWorkerKousin.DoWork
         Try
-            ' Result starts at -255 so an exception swallowed below still reaches
-            ' RunWorkerCompleted as a failure.
+            ' Result starts at -255 as the failure result. An exception is passed on to
+            ' RunWorkerCompleted through e.Error.
             e.Result = -255
             Dim intRtn As Integer = -255
 
@@ -1760,6 +1760,7 @@ btnF9.Enter, btnF10.Enter, btnF11.Enter, btnF12.Enter
             e.Result = intRtn
 
         Catch ex As Exception
+            Throw
         End Try
 
     End Sub
@@ -1772,7 +1773,10 @@ btnF9.Enter, btnF10.Enter, btnF11.Enter, btnF12.Enter
         Try
             ' Only -255 is treated as failure. Success returns the screen to key entry, so the
             ' saved tiers are shown again only after another load.
-            If CInt(e.Result) = -255 Then
+            If e.Error IsNot Nothing Then
+                MessageBox.Show(e.Error.Message, "数量別売上単価登録", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                FK01.FK01_FncToTopGamenEx(Me.Handle, errMsg)
+            ElseIf CInt(e.Result) = -255 Then
                 'エラー：トップ画面へ
                 FK01.FK01_FncToTopGamenEx(Me.Handle, errMsg)
             Else

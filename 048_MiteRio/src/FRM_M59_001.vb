@@ -2046,7 +2046,8 @@ Public Class FRM_M59_001
 
     Private Sub bgWorkerKousin_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bgWorkerKousin.DoWork
         Try
-            ' Preset so that an exception inside KousinTokskHinTnk is reported as -255.
+            ' Preset as the failure result. An exception from KousinTokskHinTnk is passed on to
+            ' RunWorkerCompleted through e.Error.
             e.Result = -255
 
             Dim intRtn As Integer = -255
@@ -2056,7 +2057,7 @@ Public Class FRM_M59_001
             e.Result = intRtn
 
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
@@ -2071,7 +2072,10 @@ Public Class FRM_M59_001
         Try
             ' -255 leads to FK01_FncToTopGamenEx. Success returns the screen to key entry with the
             ' key fields still filled in.
-            If CInt(e.Result) = -255 Then
+            If e.Error IsNot Nothing Then
+                MessageBox.Show(e.Error.Message, "鋼種形状寸法別単価登録", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                FK01.FK01_FncToTopGamenEx(Me.Handle, strErrMsg)
+            ElseIf CInt(e.Result) = -255 Then
                 FK01.FK01_FncToTopGamenEx(Me.Handle, strErrMsg)
             Else
                 '画面入力初期化

@@ -623,8 +623,8 @@ Partial Public Class FRM_M42_001
     Private Sub bgWorkerKousin_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bgWorkerKousin.DoWork
         Try
 
-            ' -255 is preset so an exception from KousinSirsk, which is swallowed below, still
-            ' reports failure to RunWorkerCompleted.
+            ' -255 is preset as the failure result. An exception from KousinSirsk is passed on
+            ' to RunWorkerCompleted through e.Error.
             e.Result = -255
 
             Dim intRsltKousin As Integer = -255
@@ -635,7 +635,7 @@ Partial Public Class FRM_M42_001
             e.Result = intRsltKousin
 
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
@@ -652,7 +652,10 @@ Partial Public Class FRM_M42_001
 
             ' -255 means the update did not complete, so the screen returns to the top menu. Any
             ' other result redisplays whichever panel, list or detail, was current.
-            If CInt(e.Result) = -255 Then
+            If e.Error IsNot Nothing Then
+                MessageBox.Show(e.Error.Message, "仕入先登録", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                FK01_FncToTopGamenEx(Me.Handle, strErrInfo)
+            ElseIf CInt(e.Result) = -255 Then
                 FK01_FncToTopGamenEx(Me.Handle, strErrInfo)
 
             Else
