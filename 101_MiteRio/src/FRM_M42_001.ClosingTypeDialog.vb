@@ -156,7 +156,7 @@ Partial Public Class FRM_M42_001
                     cboItiranCombo.Items.RemoveAt(0)
                     cboItiranCombo.Items.Insert(0, New GrapeCity.Win.Editors.ListItem( _
                                               New GrapeCity.Win.Editors.SubItem(CreateSimeTypeString(m_curRow), "", ContentAlignment.MiddleLeft, False, True)))
-                    cboItiranCombo.Items(cboItiranCombo.Items.Count - 1).Tag = "0"
+                    cboItiranCombo.Items(0).Tag = "0"
                     cboItiranCombo.SelectedIndex = 0
 
                     .Cells(m_curRow, 37).Text = cboItiranCombo.Text
