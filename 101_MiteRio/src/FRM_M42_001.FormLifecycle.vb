@@ -385,7 +385,7 @@ Partial Public Class FRM_M42_001
             If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", wkString) = 0 And wkString <> "" Then
                 If wkString = CStr(FormWindowState.Maximized) Then
                     Me.WindowState = FormWindowState.Maximized
-                ElseIf wkString <> CStr(FormWindowState.Normal) Then
+                ElseIf wkString = CStr(FormWindowState.Normal) Then
 
                     ' CInt throws on non-numeric text. The Catch below reports it, and the panel
                     ' chosen from SyokiGamen is then never shown.
