@@ -182,7 +182,11 @@ Partial Public Class FRM_M42_001
                     Else
                         SyoriBtnChg(SyoriBtnIdxCom.F9, SyoriBtnState.OutOfUse)
                     End If
-                    SyoriBtnChg(SyoriBtnIdxCom.F10, SyoriBtnState.CanUse)
+                    If m_kengenPrn Then
+                        SyoriBtnChg(SyoriBtnIdxCom.F10, SyoriBtnState.CanUse)
+                    Else
+                        SyoriBtnChg(SyoriBtnIdxCom.F10, SyoriBtnState.OutOfUse)
+                    End If
                     If m_kengenAdd Then
                         SyoriBtnChg(SyoriBtnIdxCom.F11, SyoriBtnState.CanUse)
                     Else
