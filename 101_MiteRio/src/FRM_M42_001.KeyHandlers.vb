@@ -650,7 +650,7 @@ Partial Public Class FRM_M42_001
 
                 Case 71
                     '相殺科目、取引先名称出力を行う
-                    .Cells(m_curRow, 71).Text = txtItiranMstCd.m_Rm
+                    .Cells(m_curRow, 72).Text = txtItiranMstCd.m_Rm
             End Select
         End With
         '-----------------------------------------------------------------------------------------------------
@@ -744,6 +744,7 @@ Partial Public Class FRM_M42_001
 
 
             '条件指定を配列にセット
+            Dim setJoken As New MethodInvoker(Sub()
             With m_clsSirsk.m_Joken
                 ' The conditions are reset first so filters from the previous search do not carry
                 ' over.
@@ -769,6 +770,8 @@ Partial Public Class FRM_M42_001
                 End If
 
             End With
+            End Sub)
+            If Me.InvokeRequired Then Me.Invoke(setJoken) Else setJoken()
 
             'DB読込み
             lNo = m_clsSirsk.GetSirsk(m_sirskData, strRtn)    'm_sirskDataに取得
