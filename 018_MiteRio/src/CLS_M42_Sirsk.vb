@@ -1978,7 +1978,7 @@ UPDATE_ERR:
             '使用区分(SIYO_KBN)が停止の分も含まれる点に注意
             IntRtnCode = FncDeleteCheck(PI_Cd, PO_ErrMsg)
             ' The usage check runs before the transaction and without locks on the other tables.
-            ' Any hit returns -255, with the table named in PO_ErrMsg.
+            ' Any hit returns 15, with the table named in PO_ErrMsg.
             If IntRtnCode < 0 Then
                 GoTo DeleteCheck_ERR
             End If
@@ -2433,7 +2433,7 @@ LockMyRec_End:
         Dim FncRet As Integer = -255
         Try
             ' Returns 0 only when the code appears in none of the fifteen usages below and no
-            ' other supplier names it as payee. A hit or a failed query returns -255 with the
+            ' other supplier names it as payee. A hit returns 15 and a failed query -255, with the
             ' reason in PO_ErrMsg.
             PO_ErrMsg = ""
 
@@ -2523,6 +2523,7 @@ LockMyRec_End:
                 ' deletion is refused.
                 If RtnCode = Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "この仕入先は" & TableNm_Jp & "で使用されているため削除できません(仕入先コード[" & PI_DelCd & "])"
+                    FncRet = 15
                     GoTo DeleteCheck_End
                 End If
 
@@ -2551,6 +2552,7 @@ LockMyRec_End:
             If RtnCode = Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "この仕入先は" & myDs.Tables(0).Rows(0).Item("SIRSK_CD") & " " & myDs.Tables(0).Rows(0).Item("SIRSK_NM1") & _
                             "で支払先に指定されているため削除できません(仕入先コード[" & PI_DelCd & "])"
+                FncRet = 15
                 GoTo DeleteCheck_End
             End If
 

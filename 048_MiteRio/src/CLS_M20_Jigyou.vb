@@ -830,8 +830,8 @@ Public Class CLS_M20_Jigyou
             DelChkReturn = FncDeleteCheck(PI_Cd, PO_ErrMsg)
 
             ' Any negative result stops the delete before a transaction is begun or a lock taken.
-            ' This includes an office still in use, where the check returns -255 and names the
-            ' table in PO_ErrMsg.
+            ' An office still in use returns 15 instead, and the check names the table in
+            ' PO_ErrMsg.
             If DelChkReturn < 0 Then
                 Exit Try
 
@@ -1150,11 +1150,12 @@ Public Class CLS_M20_Jigyou
                 Select Case Rtn
 
                     ' Ok means at least one row of this company in that table carries the code.
-                    ' The office then counts as in use, and the check ends at -255 with that table
+                    ' The office then counts as in use, and the check ends at 15 with that table
                     ' named.
                     Case Com01Def.Com01Err.Ok
                         '削除エラーのメッセージを設定する
                         PO_ErrMsg = "この事業所は" & TableNm_MeiUp & "で使用されているため削除できません(事業所コード[" & PI_DelCd & "])"
+                        FncDeleteCheck = 15
 
                         Exit Try
 

@@ -895,7 +895,8 @@ Public Class CLS_M23_Kaisyu
     '　機能      : 回収方法マスタ1件削除時の使用チェック
     '　関数名    : Function FncDeleteCheck() 
     '　戻り値    :    0 : 正常
-    '             : -255 : 使用のため削除不可・異常
+    '             :   15 : 使用のため削除不可
+    '             : -255 : 異常
     '　引数      : I PI_DelCd   : 削除する回収方法コード
     '             : O PO_ErrMsg  : エラーの場合エラーメッセージが返る
     '　備考      :
@@ -977,6 +978,7 @@ Public Class CLS_M23_Kaisyu
                 If cmCom01Err = Com01Def.Com01Err.Ok Then
                     '使用中
                     PO_ErrMsg = "この回収方法は" & udtTaisyou & "で使用されているため削除できません(回収方法コード[" & PI_DelCd & "])"
+                    intResult = 15
                     Exit Try
                 ElseIf cmCom01Err <> Com01Def.Com01Err.Inv Then
                     '異常終了

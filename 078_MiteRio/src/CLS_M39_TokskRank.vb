@@ -679,6 +679,7 @@ Public Class CLS_M39_TokskRank
 				' means none was found, and the next table is checked.
 				If w_Res = Com01Def.Com01Err.Ok Then
 					PO_ErrMsg = "この得意先ランクは" & w_TblNm & "で使用されているため削除できません(得意先ランクコード[" & PI_DelCd & "])"
+					FncDeleteCheck = 15
 					Exit Try
 				ElseIf w_Res <> Com01Def.Com01Err.Inv Then
 					PO_ErrMsg = w_TblNm & "での使用チェックに失敗しました(得意先ランクコード[" & PI_DelCd & "])"
@@ -691,8 +692,8 @@ Public Class CLS_M39_TokskRank
 				
 			Loop While w_R <= 20
 			
-			' Zero is returned only when no listed table references the code. Every other outcome
-			' stays at -255.
+			' Zero is returned only when no listed table references the code. A referencing table
+			' returns 15, and every other outcome stays at -255.
 			FncDeleteCheck = 0
 			
 		Catch ex As Exception

@@ -658,7 +658,7 @@ Public Class CLS_M67_HYOMEN
             '削除可能かのチェック（他で使用中チェック）
             iRet = FncDeleteCheck(PI_Cd, PO_ErrMsg)
 
-            ' FncDeleteCheck reports both an in-use code and a failed check as a negative value
+            ' FncDeleteCheck reports an in-use code as 15 and a failed check as a negative value,
             ' with PO_ErrMsg set. Either one stops here before any transaction is opened.
             If iRet < 0 Then
                 '処理エラー
@@ -836,8 +836,8 @@ Public Class CLS_M67_HYOMEN
     ''' <remarks></remarks>
     Public Function FncDeleteCheck(ByVal PI_DelCd As String, ByRef PO_ErrMsg As String) As Integer
 
-        ' Returns 0 when no checked table refers to PI_DelCd. Otherwise it returns -255 with
-        ' PO_ErrMsg set, both when a reference is found and when a check fails.
+        ' Returns 0 when no checked table refers to PI_DelCd. Otherwise it returns 15 when a
+        ' reference is found and -255 when a check fails, with PO_ErrMsg set.
         FncDeleteCheck = -255
 
         Dim strSQL As String
@@ -881,6 +881,7 @@ Public Class CLS_M67_HYOMEN
                 ' means none was found, and the loop continues.
                 If ComErrCd = 0 Then
                     PO_ErrMsg = "この表面処理は" & strChkTblNM & "で使用されているため削除できません(表面処理コード[" & PI_DelCd & "])"
+                    FncDeleteCheck = 15
                     Exit Try
                 End If
                 If ComErrCd <> Com01Def.Com01Err.Inv Then

@@ -426,13 +426,13 @@ INCH_END:
                 strSQL = strSQL & " SO.TRK_YMD >= '" & EscapeSql(.TrkDate1) & "' AND "
             End If
             If .TrkDate2 <> "" Then
-                strSQL = strSQL & " SO.TRK_YMD <= '" & EscapeSql(.TrkDate2) & "' AND "
+                strSQL = strSQL & " SO.TRK_YMD <= '" & EscapeSql(.TrkDate2) & If(InStr(.TrkDate2, ":") = 0, " 23:59:59", "") & "' AND "
             End If
             If .MntDate1 <> "" Then
                 strSQL = strSQL & " SO.MNT_YMD >= '" & EscapeSql(.MntDate1) & "' AND "
             End If
             If .MntDate2 <> "" Then
-                strSQL = strSQL & " SO.MNT_YMD <= '" & EscapeSql(.MntDate2) & "' AND "
+                strSQL = strSQL & " SO.MNT_YMD <= '" & EscapeSql(.MntDate2) & If(InStr(.MntDate2, ":") = 0, " 23:59:59", "") & "' AND "
             End If
             If .Inpman <> "" Then
                 strSQL = strSQL & " SO.INPMAN = '" & EscapeSql(.Inpman) & "' AND "
@@ -1050,9 +1050,9 @@ INCH_END:
                 OutParam = Database.ExecuteAdapter(strSQL, ds, "")
                 '存在
                 If OutParam = Com01Def.Com01Err.Ok Then
-                    ' An in-use warehouse leaves the result at -255. Only PO_ErrMsg tells it apart
-                    ' from a failed query.
+                    ' An in-use warehouse returns 15, which tells it apart from a failed query.
                     PO_ErrMsg = "この倉庫は使用されているため削除できません。(" & strUseNm & "　倉庫コード[" & PI_DelCd & "])"
+                    FncDeleteCheck = 15
                     GoTo INCH_END
                 ElseIf OutParam <> Com01Def.Com01Err.Inv Then
                     PO_ErrMsg = "使用チェックに失敗しました(" & strUseNm & "　倉庫コード[" & PI_DelCd & "])"
