@@ -282,6 +282,9 @@ Public Class WarehouseStockForm
             Case Keys.F1
                 e.Handled = True
                 ' F1 does the same as the Display button, including the unsaved-edits prompt.
+                If btnHyoji.Enabled = False Then
+                    Exit Select
+                End If
                 Call btnHyoji_Click(Nothing, Nothing)
         End Select
     End Sub
@@ -615,7 +618,7 @@ ExitRoutine:
                 Case MyMode.KakuteiChangeed
 
                     ' This check runs after the one above, so the final F5 state in this mode
-                    ' follows m_kengenEdt alone.
+                    ' follows the add, edit and delete rights.
                     If btnF5.Enabled = False Then
                         If m_kengenAdd Or m_kengenEdt Or m_kengenDel Then
                             SyoriBtnChg(SyoriBtnIdxCom.F5, SyoriBtnState.CanUse)
@@ -624,7 +627,7 @@ ExitRoutine:
                         End If
                     End If
 
-                    If m_kengenEdt Then
+                    If m_kengenAdd Or m_kengenEdt Or m_kengenDel Then
                         SyoriBtnChg(SyoriBtnIdxCom.F5, SyoriBtnState.CanUse)
                     Else
                         SyoriBtnChg(SyoriBtnIdxCom.F5, SyoriBtnState.OutOfUse)
@@ -1675,7 +1678,7 @@ ExitRoutine:
             ' count.
             ShowEditor(0, 8)
 
-            ShowSetumei(0, enmCol.Saidai_Insu)
+            ShowSetumei(0, enmCol.Saitei_Insu)
 
             SubChangeMode(MyMode.Kakutei)
         Catch ex As Exception
@@ -1949,7 +1952,7 @@ ExitRoutine:
                     If ws.Cells(iRow, enmCol.HinCd).Text = "" Then
                         M_ERRMSG = "商品ｺｰﾄﾞを入力して下さい。"
                         M_CheckRow = iRow
-                        M_CheckCol = enmCol.DelBtn
+                        M_CheckCol = enmCol.HinCd
                         Exit Try
                     End If
 
@@ -2638,6 +2641,9 @@ ExitRoutine:
         Catch ex As Exception
             Dim trace As New StackTrace
             Dim M_StackTrace As StackFrame = trace.GetFrame(0)
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf _
+                & New Diagnostics.StackTrace().GetFrame(0).GetMethod().ReflectedType.ToString() _
+                & vbCrLf & New Diagnostics.StackTrace().GetFrame(0).GetMethod().Name
         Finally
             Try
                 If M_ADOWriteDS Is Nothing = False Then
