@@ -441,7 +441,7 @@ Partial Public Class FRM_M52_001
                                 ' this screen. For example, if an earlier row has "ab-1" and a
                                 ' later row has "AB-1", the later row is flagged and the first one
                                 ' passes.
-                                If lstChkCd.Item(j).Trim.ToLower = .Cells(i, m_cdCol).Text.ToLower Then
+                                If lstChkCd.Item(j).Trim.ToLower = .Cells(i, m_cdCol).Text.Trim.ToLower Then
                                     strErrMsg = "指定されたｺｰﾄﾞの前に同じｺｰﾄﾞが指定されています。" & vbCrLf & _
                                          "同じｺｰﾄﾞで登録する事は出来ません。"
                                     intCheckRow = i
