@@ -395,7 +395,7 @@ Partial Public Class FRM_M52_001
 
                     lblJurEndsDay.Text = Com06.Com06_DayFmt(.JUR_ENDS_DAY)
 
-                    lblJurEndsTnkNuki.Text = Format(.JUR_ENDU_TNK_NUKI, gstrFmtTankaSyosuDisp)
+                    lblJurEndsTnkNuki.Text = Format(.JUR_ENDS_TNK_NUKI, gstrFmtTankaSyosuDisp)
 
                     lblMntYmd.Text = .MNT_YMD
                     lblInpman.Text = .INPMAN
@@ -662,7 +662,7 @@ Partial Public Class FRM_M52_001
             e.Result = intSts
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, "商品登録", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Try
 
     End Sub
