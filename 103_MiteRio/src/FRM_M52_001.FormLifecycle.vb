@@ -334,18 +334,20 @@ Partial Public Class FRM_M52_001
             Else
                 Select Case objMenu.Text
                     Case "初期値設定(&D)"
-                        Dim mdgIni As New FRM_M52_005
-                        If mdgIni.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then Exit Sub
+                        Using mdgIni As New FRM_M52_005
+                            If mdgIni.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then Exit Sub
+                        End Using
 
                     Case "一覧表示項目設定(&I)"
-                        Dim frmIni As New FRM_M52_ItiranCol
-                        ' The settings file is read only when no column selection is in memory
-                        ' yet. The file is written and the list columns are reapplied only when
-                        ' the dialog returns OK.
-                        If m_itiranColSelect Is Nothing Then ReadSetteiFile()
-                        If frmIni.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then Exit Sub
-                        WriteSetteiFile()
-                        SetColumnHyoji_Itiran()
+                        Using frmIni As New FRM_M52_ItiranCol
+                            ' The settings file is read only when no column selection is in memory
+                            ' yet. The file is written and the list columns are reapplied only when
+                            ' the dialog returns OK.
+                            If m_itiranColSelect Is Nothing Then ReadSetteiFile()
+                            If frmIni.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then Exit Sub
+                            WriteSetteiFile()
+                            SetColumnHyoji_Itiran()
+                        End Using
 
                 End Select
             End If
