@@ -84,9 +84,11 @@ Partial Public Class FRM_M52_001
                 SpdComm.SetCellState(spdMaster.ActiveSheet, PI_FirstRow, l_intCol, PI_LastRow, l_intCol, SpdComm.genmCellState.UnEditable_Skip)
 
                 ' This must stay last: its per-row locks override the blanket and column states
-                ' set above. It resets PO_ErrMsg and fills it only on failure, and its return
-                ' value is not checked here.
-                SetSpdCellLock_ByVal(PI_FirstRow, PI_LastRow, PO_ErrMsg)
+                ' set above. It resets PO_ErrMsg and fills it only on failure, and a failure
+                ' ends this function with -255.
+                If SetSpdCellLock_ByVal(PI_FirstRow, PI_LastRow, PO_ErrMsg) < 0 Then
+                    Exit Function
+                End If
 
             Else
                 '全セル入力不可
