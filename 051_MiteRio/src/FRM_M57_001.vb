@@ -1087,7 +1087,7 @@ Public Class FRM_M57_001
                     '削除
                     SpdComm.SetCellState(spdMaster.ActiveSheet, PI_Row, CInt(enmCol.BnrCd), PI_Row, .ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
                     .Cells(PI_Row, CInt(enmCol.BnrCd), PI_Row, .ColumnCount - 1).BackColor = SpdComm.spdDeathRowBackColor
-                    .RowHeader.Rows(m_curRow).BackColor = FK01.gcolorChangeRow
+                    .RowHeader.Rows(PI_Row).BackColor = FK01.gcolorChangeRow
                 Else
                     If SetSpdCellLock(PI_Row, PI_Row, wErrMsg) < 0 Then
                         Exit Try

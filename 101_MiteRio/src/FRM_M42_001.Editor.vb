@@ -714,7 +714,7 @@ Partial Public Class FRM_M42_001
                     .Cells(PI_Row, 2, PI_Row, .ColumnCount - 1).BackColor = SpdComm.spdDeathRowBackColor
 
                     '//行変更時の背景色変更
-                    .RowHeader.Rows(m_curRow).BackColor = FK01.gcolorChangeRow
+                    .RowHeader.Rows(PI_Row).BackColor = FK01.gcolorChangeRow
 
                 Else
                     '//使用不可でないならば入力を受け付ける

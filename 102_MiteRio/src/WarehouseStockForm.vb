@@ -450,10 +450,9 @@ ExitRoutine:
                 SetCellState(spdMaster.ActiveSheet, PI_Row, enmCol.HinCd, PI_Row, WkSheet.ColumnCount - 1, genmCellState.UnEditable_Skip)
                 WkSheet.Cells(PI_Row, enmCol.HinCd, PI_Row, WkSheet.ColumnCount - 1).BackColor = spdDeathRowBackColor
 
-                ' The change flag and header colour are set on m_curRow, the cell last opened by
-                ' ShowEditor.
-                WkSheet.Cells(m_curRow, enmCol.HenkoFlg).Value = "1"
-                WkSheet.RowHeader.Rows(m_curRow).BackColor = gcolorChangeRow
+                ' The change flag and header colour are set on the ticked row.
+                WkSheet.Cells(PI_Row, enmCol.HenkoFlg).Value = "1"
+                WkSheet.RowHeader.Rows(PI_Row).BackColor = gcolorChangeRow
 
             Else
                 ' 削除ボタンがチェックされていない場合はセルのロックを解除する

@@ -152,7 +152,7 @@ Partial Public Class FRM_M52_001
             If CBool(shSpd.Cells(PI_Row, 3).Value) = True Then
                 SpdComm.SetCellState(Me.spdMaster.ActiveSheet, PI_Row, 4, PI_Row, shSpd.ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
                 shSpd.Cells(PI_Row, 4, PI_Row, shSpd.ColumnCount - 1).BackColor = SpdComm.spdDeathRowBackColor
-                shSpd.RowHeader.Rows(Me.m_curRow).BackColor = FK01.gcolorChangeRow
+                shSpd.RowHeader.Rows(PI_Row).BackColor = FK01.gcolorChangeRow
             Else
                 ' A negative result leaves early. Any text put into trap is shown by Finally.
                 If SetSpdCellLock(PI_Row, PI_Row, trap) < 0 Then Exit Sub
