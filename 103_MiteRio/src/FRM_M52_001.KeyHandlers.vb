@@ -471,6 +471,7 @@ Partial Public Class FRM_M52_001
             ' any message it left in strErr is shown in Finally.
             e.Result = -255
             '検索条件設定
+            Dim setJoken As New MethodInvoker(Sub()
             With MDL_M52_Main.m_clsHin.m_Joken
                 ' Conditions are reset on every search so filters from the previous run do not
                 ' carry over.
@@ -527,6 +528,8 @@ Partial Public Class FRM_M52_001
                     .SortKey = CLS_M52_Hin.enmSortKey.Cd
                 End If
             End With
+            End Sub)
+            If Me.InvokeRequired Then Me.Invoke(setJoken) Else setJoken()
 
             If MDL_M52_Main.m_clsHin.GetHin(m_hinData, strErr) < 0 Then Exit Try
 
