@@ -1757,6 +1757,7 @@ Public Class FRM_M52_002
 
         Dim intRet As Integer
         Dim typData As DataSet = Nothing
+        Dim xlsPkg As OfficeOpenXml.ExcelPackage = Nothing
         MakeExcel_Direct = -255
 
         Try
@@ -1792,7 +1793,7 @@ Public Class FRM_M52_002
                 newFile = New System.IO.FileInfo(PI_FileNm)
             End If
 
-            Dim xlsPkg As New OfficeOpenXml.ExcelPackage(newFile)
+            xlsPkg = New OfficeOpenXml.ExcelPackage(newFile)
             Dim xlsSheet As OfficeOpenXml.ExcelWorksheet = xlsPkg.Workbook.Worksheets.Add("Sheet1")
             Dim intRowCnt As Integer = 1
             Dim i As Integer
@@ -1938,6 +1939,10 @@ Public Class FRM_M52_002
                 End If
             Catch ex As Exception
             End Try
+            If Not xlsPkg Is Nothing Then
+                xlsPkg.Dispose()
+                xlsPkg = Nothing
+            End If
         End Try
 
     End Function
