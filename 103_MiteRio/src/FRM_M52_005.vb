@@ -147,6 +147,7 @@ Public Class FRM_M52_005
             ' LIKE matches M52Def anywhere in the key. Keys not listed in the Select Case below
             ' are ignored.
             strbSQL.AppendLine("WHERE UNYO_KEY LIKE '%M52Def%' AND KAISYA_CD ='" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")
+            strbSQL.AppendLine("ORDER BY CASE WHEN UNYO_KEY = 'M52Def_LOT_FL' THEN 0 ELSE 1 END ")
 
             ds = New DataSet
             ' A nonzero return means failure. Exit Sub still runs Finally, which shows the
@@ -156,9 +157,8 @@ Public Class FRM_M52_005
                 Exit Sub
             End If
 
-            ' Rows come back in no fixed order. When the M52Def_LOT_FL row is handled after
-            ' M52Def_TANA_HOU or M52Def_GENKA_HOU, the handler call replaces those selections:
-            ' index 0 for a normal product, the tag-21 item for a lot product.
+            ' The M52Def_LOT_FL row comes first, so the handler call sets the lists before the
+            ' M52Def_TANA_HOU and M52Def_GENKA_HOU rows apply their saved selections.
             For i As Integer = 0 To ds.Tables(0).Rows.Count - 1
                 Select Case CStr(ds.Tables(0).Rows(i)("UNYO_KEY"))
                     Case "M52Def_SUR_TANI_NM"
