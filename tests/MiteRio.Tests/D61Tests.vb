@@ -456,4 +456,41 @@ Public Class D61Tests
                                                               CInt(fld.GetType().GetField("Dan").GetValue(fld)), CInt(fld.GetType().GetField("Retu").GetValue(fld))))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub Two_lines_of_one_part_from_different_lots_check_each_lot_stock()
+        Dim keep As FKDef.genmCheck3Type = FK01.gunyCHECK_ZAIKO
+        '部品1 をもう 1 行(構成 3 行目)、ロット管理する。ロット A に 10 個、ロット B に 3 個の在庫
+        FK01.gcnnMain.RunSql("INSERT INTO M66_KOUSEI_BD (KAISYA_CD, KANSEIHIN_CD, LINE_NO, HIN_CD, INSU) VALUES ('0001', '" & C_KANSEI & "', 3, '" & C_BUHIN & "', 1)", 0)
+        FK01.gcnnMain.RunSql("UPDATE M52_HIN SET LOT_FL = 1 WHERE KAISYA_CD = '0001' AND HIN_CD = '" & C_BUHIN & "'", 0)
+        FK01.gcnnMain.RunSql("INSERT INTO R31_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD, DEN_BNR_CD, DENKU_CD, SUR, LOT_RENBAN, LOT_NO) VALUES " &
+                             "('0001', '" & C_SOUKO & "', '" & C_BUHIN & "', '7', '711', 10, 990001, 'TD61A'), ('0001', '" & C_SOUKO & "', '" & C_BUHIN & "', '7', '711', 3, 990002, 'TD61B')", 0)
+        Try
+            FK01.gunyCHECK_ZAIKO = FKDef.genmCheck3Type.Err   '在庫不足はエラー(確認ダイアログなし)
+            Using f As New FRM_D61_001()
+                f.Show()
+                CType(FieldOf(f, "txtKanseihinCd"), Ctl_GcColorText).Text = C_KANSEI
+                CallForm(f, "SubModeAdd_2")
+                CType(FieldOf(f, "txtYoteiYmd"), Control).Text = C_DEN_YMD
+                CType(FieldOf(f, "txtSoukoCd"), Control).Text = C_SOUKO
+                For Each r As Integer In {0, 4, 8}
+                    SetCellStr(f, r, 5, C_SOUKO)   'fldId.Z_SOUKO_CD
+                Next
+                '1 行目: ロット A から 2 個、3 行目: ロット B から 5 個(在庫 3 個を超える)
+                For Each ln As Object() In {New Object() {0, "TD61A", "990001", 2D}, New Object() {8, "TD61B", "990002", 5D}}
+                    SetCell(f, CInt(ln(0)), 63, 1D)   'fldId.Hin_LOT_FL
+                    SetCellStr(f, CInt(ln(0)), 1, CStr(ln(1)))   'fldId.LOT_NO
+                    SetCellStr(f, CInt(ln(0)), 2, CStr(ln(2)))   'fldId.LOT_RENBAN
+                    SetCell(f, CInt(ln(0)), 13, CDec(ln(3)))   'fldId.Z_INSU
+                Next
+                Dim msg() As Object = {""}
+                Assert.True(CInt(CallForm(f, "ReadSpdToList", msg)) = 0, CStr(msg(0)))
+                msg = {Nothing, -1, -1, ""}
+                Assert.NotEqual(0, CInt(CallForm(f, "ErrCheck_2", msg)))
+                Assert.Contains("LOT連番:990002", CStr(msg(3)))
+            End Using
+        Finally
+            FK01.gunyCHECK_ZAIKO = keep
+        End Try
+    End Sub
 End Class
