@@ -101,6 +101,28 @@ Public Class DL21Tests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub F10_prints_order_sheets_with_only_their_printer_on_and_writes_the_total_heading()
+        FK01.gcnnMain.RunSql("UPDATE D22_HTU_BD SET INSU = 2, TANKA = 200, KIN = 8000 WHERE KAISYA_CD = '0001' AND HDATA_NO = 992102")
+        Dim fileNm As String = IO.Path.Combine(IO.Path.GetTempPath(), "VBReport", "注文書.xlsx")
+        If IO.File.Exists(fileNm) Then IO.File.Delete(fileNm)
+        Using closer As Timer = ReportOutput.CloseMessageBoxes(), layout As New ProgramLayout("DL21", "注文書"), frm As New FRM_DL21_001
+            '詳細設定で加工依頼書の印刷をオフ(注文書の印刷だけオン)
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, "FRM_DL21_001", MDL_DL21_Main.m_iniKeyInsatuOn(2), "0")
+            frm.chkPreview.Checked = False
+            frm.txtHtuNoFr.Text = "992102"
+            frm.txtHtuNoTo.Text = "992102"
+            Assert.Equal(New Integer() {992102}, Search(frm, frm.radTyohyo_Chu))
+            Dim jobs As Integer = ReportOutput.PrintJobCount()
+            frm.btnF10.PerformClick()
+            Assert.True(ReportOutput.WaitPrintJob(jobs))
+        End Using
+        '1 ページ目の合計金額鑑とその見出し
+        Dim cells As List(Of String) = ReportOutput.CellTexts(fileNm)
+        Assert.Contains("御見積合計金額　（税抜）", cells)
+        Assert.Equal(1, DenhaFl(992102))
+    End Sub
+
     Private Function DenhaFl(ByVal PI_HDataNo As Integer) As Integer
         Dim ds As DataSet = Nothing
         FK01.gcnnMain.ExecuteAdapter("SELECT DENHA_FL FROM D21_HTU_HD WHERE KAISYA_CD = '0001' AND HDATA_NO = " & PI_HDataNo, ds, "")
