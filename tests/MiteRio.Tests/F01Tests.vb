@@ -152,6 +152,13 @@ Public Class F01Tests
     End Sub
 
     <Fact>
+    Public Sub Extra_prices_with_their_own_top_row_are_imported()
+        '寸法区分, 鋼種コード, To寸法, 員数割増区分, 員数割増額, 重量割増区分, 重量割増額 (最上位の行もファイルにある)
+        ImportTab(AddressOf MDL_F01_ExtraTnk.Import_ExtraTnk, {0, 1, 2, 3, 4, 5, 6}, "1" & vbTab & "TF01K1" & vbTab & "10" & vbTab & "0" & vbTab & "100" & vbTab & "0" & vbTab & "5", "1" & vbTab & "TF01K1" & vbTab & "999999.99" & vbTab & "0" & vbTab & "300" & vbTab & "0" & vbTab & "7")
+        Assert.Equal("10,100,5|999999,300,7", Vals("SELECT CAST(TO_SUNPOU AS int), CAST(SUR_DEC AS int), CAST(JUR_DEC AS int) FROM M58_EXTRA_TNK_1 WHERE KAISYA_CD = '0001' AND KOUSYU_CD = 'TF01K1' ORDER BY TO_SUNPOU"))
+    End Sub
+
+    <Fact>
     Public Sub Steel_grade_prices_are_imported()
         FK01.gcnnMain.RunSql("INSERT INTO M11_KOUSYU (KAISYA_CD, KOUSYU_CD, KOUSYU_NM) VALUES ('0001', 'TF01K1', N'鋼種壱')")
         FK01.gcnnMain.RunSql("INSERT INTO M12_KEIJOU (KAISYA_CD, KEIJOU_CD, KEIJOU_NM, JUR_KEI_FL) VALUES ('0001', 'TJ1', N'形状壱', 1)")
