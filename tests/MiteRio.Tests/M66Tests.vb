@@ -59,6 +59,19 @@ Public Class M66Tests
     End Sub
 
     <Fact>
+    Public Sub A_product_is_read_once_with_its_numbered_lines_even_when_a_component_left_the_item_master()
+        Dim msg As String = ""
+        Assert.Equal(0, m_cls.FncInsert(NewKousei(), True, msg))
+        FK01.gcnnMain.RunSql("DELETE FROM M52_HIN WHERE KAISYA_CD = '0001' AND HIN_CD = 'TK66C'")
+        '画面(FRM_M66_001)と同じ読み方
+        Dim lst As New List(Of CLS_M66_Kousei.gtypKouseiHd)
+        Assert.True(m_cls.GetKouseiHin("TK66A", lst, msg) = 0, msg)
+        Assert.Equal(1, lst.Count)
+        Assert.Equal(New Integer() {1, 2}, lst(0).bd.Select(Function(bd) bd.LINE_NO).ToArray())
+        Assert.Equal("", lst(0).bd(1).HIN_NM)
+    End Sub
+
+    <Fact>
     Public Sub A_component_ticked_for_deletion_and_entered_again_passes_the_save_check()
         Using closer As Timer = ReportOutput.CloseMessageBoxes(), layout As New ProgramLayout("M66", "構成品登録"), f As New FRM_M66_001
             f.Show()
