@@ -51,6 +51,8 @@ Public Class F10Tests
         FK01.gcnnMain.RunSql("DELETE FROM WF10_RUIKEI WHERE KAISYA_CD='0001'", 0)
         FK01.gcnnMain.RunSql("DELETE FROM WF10_CALC_GENKA WHERE KAISYA_CD='0001'", 0)
         FK01.gcnnMain.RunSql("DELETE FROM C15_UNYO WHERE KAISYA_CD='0001' AND PG_ID='F10' AND UNYO_KEY='CALC_GENKA_KAISUU'", 0)
+        FK01.gcnnMain.RunSql("DELETE FROM D62_PRD_BD WHERE KAISYA_CD IN ('0001', '9999') AND DATA_NO=980803", 0)
+        FK01.gcnnMain.RunSql("DELETE FROM D61_PRD_HD WHERE KAISYA_CD IN ('0001', '9999') AND DATA_NO=980803", 0)
     End Sub
 
     Private ReadOnly m_oldKaisiYmd As String = FK01.gunyZAIKO_KAISI_YMD
@@ -132,6 +134,20 @@ Public Class F10Tests
         Dim ds As New DataSet
         Assert.Equal(0, CInt(FK01.gcnnMain.ExecuteAdapter("SELECT UNYO_VAL FROM C15_UNYO WHERE PG_ID='F10' AND UNYO_KEY='CALC_GENKA_KAISUU' AND KAISYA_CD='0001'", ds, "")))
         Assert.Equal("3", ds.Tables(0).Rows(0)("UNYO_VAL").ToString.Trim)
+    End Sub
+
+    <Fact>
+    Public Sub UpdatePrdHdKin_SumsOnlyThisCompanysLines()
+        '同じデータNoの生産伝票が別の会社(9999)にもある
+        Run("INSERT INTO D61_PRD_HD (KAISYA_CD, DATA_NO, START_YMD) VALUES ('0001', 980803, '20991215'), ('9999', 980803, '20991215')")
+        Run("INSERT INTO D62_PRD_BD (KAISYA_CD, DATA_NO, MEI_SEQ, K_KIN) VALUES ('0001', 980803, 1, 1000), ('9999', 980803, 1, 500)")
+        Dim msg As String = ""
+        Using owner As New Form
+            Assert.True(0 = CostRecalcModule.UpdateD61_PRD_HD_KIN(owner, "20991201", "20991231", "", msg), msg)
+        End Using
+        Dim ds As New DataSet
+        Assert.Equal(0, CInt(FK01.gcnnMain.ExecuteAdapter("SELECT KIN FROM D61_PRD_HD WHERE KAISYA_CD='0001' AND DATA_NO=980803", ds, "")))
+        Assert.Equal(1000D, CDec(ds.Tables(0).Rows(0)("KIN")))
     End Sub
 
     <Fact>
