@@ -24,6 +24,7 @@ Public Class LS01Tests
         FK01.gcnnMain.RunSql("DELETE FROM C06_DENKU WHERE KAISYA_CD = '0001' AND DENKU_CD = 'L1X'")
         FK01.gcnnMain.RunSql("DELETE FROM M42_SIRSK WHERE KAISYA_CD = '0001' AND SIRSK_CD = 'LS01SIR'")
         FK01.gcnnMain.RunSql("DELETE FROM WLS01_HATTYU_NYUUKA WHERE KAISYA_CD = '0001' AND TANID = '" & ProgramRunner.C_TANMATU & "'")
+        FK01.gcnnMain.RunSql("DELETE FROM C15_UNYO WHERE KAISYA_CD = '0001' AND PG_ID = 'LS01' AND TAN_CD = '' AND UNYO_KEY LIKE 'Joken%'")
     End Sub
 
     Private ReadOnly m_owner As New Form
@@ -62,6 +63,32 @@ Public Class LS01Tests
         Assert.True(MDL_LS01_001.GetGokeiData(MDL_LS01_Main.m_curJoken, ds, msg) = 0, msg)
         '仕入先1件の行と、その計・総合計の行
         Assert.Equal(3, ds.Tables(0).Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub GetData_with_no_order_state_ticked_finds_no_lines()
+        SetJoken("仕入先別発注明細表(１行形式)")
+        '詳細設定で状態(未発注・発注済・一部入荷)をすべて外す
+        MDL_LS01_Main.m_curJoken.HtuState_Mit = False
+        MDL_LS01_Main.m_curJoken.HtuState_Htu = False
+        MDL_LS01_Main.m_curJoken.HtuState_Sit = False
+        Dim ds As New DataSet, msg As String = ""
+        Assert.True(MDL_LS01_001.GetData(MDL_LS01_Main.m_curJoken, ds, msg) = 0, msg)
+        Assert.Equal(0, ds.Tables(0).Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub SaveUserJoken_then_SetUserJoken_reads_the_fifth_item_class_back()
+        FK01.gstrPgID = "LS01"
+        SetJoken("仕入先別発注明細表(１行形式)")
+        Const C_USER_JOKEN As String = "LS01テスト条件"
+        MDL_LS01_Main.m_curJoken.JokenNm = C_USER_JOKEN
+        MDL_LS01_Main.m_curJoken.HinBnrCd5 = "B5"
+        Dim msg As String = ""
+        Assert.True(MDL_LS01_001.SaveUserJoken(C_USER_JOKEN, MDL_LS01_Main.m_curJoken, msg) = 0, msg)
+        MDL_LS01_Main.m_curJoken.HinBnrCd5 = ""
+        Assert.True(MDL_LS01_001.SetUserJoken(C_USER_JOKEN, msg) = 0, msg)
+        Assert.Equal("B5", MDL_LS01_Main.m_curJoken.HinBnrCd5.Trim)
     End Sub
 
     <Fact>
