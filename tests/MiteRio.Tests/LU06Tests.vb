@@ -59,6 +59,16 @@ Public Class LU06Tests
     End Sub
 
     <Fact>
+    Public Sub GetData_with_sort_key_1_left_blank_still_lists_the_lines()
+        SetJoken()
+        ' 商品分類の名称が空の運用設定では、並べ替え１の一覧にも空の項目が並ぶ
+        MDL_LU06_Main.m_curJoken.Key(1) = ""
+        Dim ds As New DataSet, msg As String = ""
+        Assert.True(JokenPersistence.GetData(MDL_LU06_Main.m_curJoken, ds, msg) = 0, msg)
+        Assert.Equal(3, ds.Tables(0).Rows.Count)
+    End Sub
+
+    <Fact>
     Public Sub GetGokeiData_totals_per_order_number()
         SetJoken()
         MDL_LU06_Main.m_curJoken.SyukeiGokei = True
