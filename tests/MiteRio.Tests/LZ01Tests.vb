@@ -62,6 +62,23 @@ Public Class LZ01Tests
     End Sub
 
     <Fact>
+    Public Sub GetData_sorts_by_a_product_class_under_its_configured_title()
+        Dim keep As String = FK01.gstrHIN_BNR1
+        Try
+            '並べ替えの一覧は運用設定の分類名称(HIN_BNR1)を出す
+            FK01.gstrHIN_BNR1 = "LZ01分類"
+            Dim ds As New DataSet, msg As String = ""
+            SetJoken("処理別入出庫明細表")
+            MDL_LZ01_Main.m_curJoken.Key(1) = FK01.gstrHIN_BNR1
+            Assert.True(MDL_LZ01_001.GetData(MDL_LZ01_Main.m_curJoken, ds, msg) = 0, msg)
+            Assert.Equal(2, ds.Tables(0).Rows.Count)
+            Assert.Equal("HIN_BNR_CD1", MDL_LZ01_Main.m_curJoken.ColNm_Key(1))
+        Finally
+            FK01.gstrHIN_BNR1 = keep
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub GetGokeiData_totals_in_and_out()
         Dim ds As New DataSet, msg As String = ""
         SetJoken("入出庫合計表")
