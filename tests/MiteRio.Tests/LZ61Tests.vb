@@ -26,6 +26,7 @@ Public Class LZ61Tests
         FK01.gcnnMain.RunSql("DELETE FROM D62_PRD_BD WHERE KAISYA_CD = '0001' AND DATA_NO BETWEEN 996151 AND 996154")
         FK01.gcnnMain.RunSql("DELETE FROM D61_PRD_HD WHERE KAISYA_CD = '0001' AND DATA_NO BETWEEN 996151 AND 996154")
         FK01.gcnnMain.RunSql("DELETE FROM M52_HIN WHERE KAISYA_CD = '0001' AND HIN_CD = 'TLZ61HIN'")
+        FK01.gcnnMain.RunSql("DELETE FROM M50_SOUKO WHERE KAISYA_CD = '0001' AND SOUKO_CD IN ('T61K', 'T61Z', 'T61N')")
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -41,13 +42,25 @@ Public Class LZ61Tests
         Return Activator.CreateInstance(Type.GetType("MiteRio.CellDefinitions+Joken, FkHb_LZ61", True))
     End Function
 
-    Private Function Load(ByVal PI_Mi As Boolean, ByVal PI_Start As Boolean, ByVal PI_Finish As Boolean) As String()
+    ''' <summary>既定条件(伝票No別明細表４行形式)に伝票日付の範囲を入れた条件</summary>
+    Private Shared Function DenJoken() As Object
         Dim a() As Object = {NewJoken(), MDL_LZ61_Main.C_DEFAULT_JOKEN_DEN_4, ""}
         Assert.True(Cell("SetDefaultJoken", a) = 0, CStr(a(2)))
         Dim j As Object = a(0)
         j.JigyouCd = ""
         j.DenYmdFr = "20980201"
         j.DenYmdTo = "20980228"
+        Return j
+    End Function
+
+    Private Shared Function Rows(ByVal PI_Joken As Object) As DataRow()
+        Dim b() As Object = {PI_Joken, New DataSet, ""}
+        Assert.True(Cell("GetData", b) = 0, CStr(b(2)))
+        Return CType(b(1), DataSet).Tables(0).Rows.Cast(Of DataRow).ToArray()
+    End Function
+
+    Private Function Load(ByVal PI_Mi As Boolean, ByVal PI_Start As Boolean, ByVal PI_Finish As Boolean) As String()
+        Dim j As Object = DenJoken()
         j.PrdState_Mi = PI_Mi
         j.PrdState_Start = PI_Start
         j.PrdState_Finish = PI_Finish
@@ -70,6 +83,30 @@ Public Class LZ61Tests
         '既定は生産中と完了だけ
         Assert.Equal(New String() {"996152-1:生産中", "996153-1:完了"}, Load(False, True, True))
         Assert.Equal(New String() {"996151-1:未着手", "996151-2:未着手"}, Load(True, False, False))
+    End Sub
+
+    <Fact>
+    Public Sub Without_sort_keys_the_lines_are_listed_by_data_number()
+        Dim j As Object = DenJoken()
+        j.PrdState_Mi = True
+        Dim keys() As String = CType(j.Key, String())
+        keys(1) = ""
+        keys(2) = ""
+        keys(3) = ""
+        Assert.Equal(New String() {"996151-1", "996151-2", "996152-1", "996153-1"},
+                     Rows(j).Select(Function(r) CInt(r("DATA_NO")) & "-" & CInt(r("LINE_NO"))).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub Each_line_shows_its_own_material_and_stock_in_warehouse()
+        FK01.gcnnMain.RunSql("INSERT INTO M50_SOUKO (KAISYA_CD, SOUKO_CD, SOUKO_RM) VALUES " &
+                             "('0001', 'T61K', N'構成倉庫'), ('0001', 'T61Z', N'材料倉庫'), ('0001', 'T61N', N'入庫倉庫')")
+        FK01.gcnnMain.RunSql("UPDATE D62_PRD_BD SET K_SOUKO_CD = 'T61K', Z_SOUKO_CD = 'T61Z', N_SOUKO_CD = 'T61N' " &
+                             "WHERE KAISYA_CD = '0001' AND DATA_NO = 996152")
+        Dim r As DataRow = Rows(DenJoken()).Single(Function(x) CInt(x("DATA_NO")) = 996152)
+        Assert.Equal("構成倉庫", CStr(r("K_SOUKO_RM")))
+        Assert.Equal("材料倉庫", CStr(r("Z_SOUKO_RM")))
+        Assert.Equal("入庫倉庫", CStr(r("N_SOUKO_RM")))
     End Sub
 
     <Fact>
