@@ -74,6 +74,26 @@ Public Class LZ65Tests
     End Sub
 
     <Fact>
+    Public Sub Trailing_display_items_without_caption_are_dropped_and_the_read_goes_on()
+        '商品分類の名称が運用設定で空なら、その表示項目も見出しが空
+        Dim strSave As String = FK01.gstrHIN_BNR1
+        Try
+            FK01.gstrHIN_BNR1 = ""
+            SetJoken("20260201", "20260228")
+            MDL_LZ65_Main.m_curJoken.LineCount = 1
+            MDL_LZ65_Main.m_curJoken.Hyoji_1.Add(ProcessingReportData.MakeCellDef("伝票No"))
+            MDL_LZ65_Main.m_curJoken.Hyoji_1.Add(ProcessingReportData.MakeCellDef("商品分類１名"))
+            MDL_LZ65_Main.m_curJoken.Hyoji_1.Add(ProcessingReportData.MakeCellDef("商品分類１名"))
+            Dim ds As New DataSet, msg As String = ""
+            Assert.True(ProcessingReportData.GetData(MDL_LZ65_Main.m_curJoken, ds, msg) = 0, msg)
+            Assert.Equal(4, ds.Tables(0).Rows.Count)
+            Assert.Equal(New String() {"伝票No"}, MDL_LZ65_Main.m_curJoken.Hyoji_1.Select(Function(c) c.JpnNm).ToArray())
+        Finally
+            FK01.gstrHIN_BNR1 = strSave
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub A_period_without_slips_gives_no_rows()
         SetJoken("20250101", "20250131")
         Dim ds As New DataSet, msg As String = ""
