@@ -196,6 +196,25 @@ Public Class M32Tests
         End Using
     End Sub
 
+    ''' <summary>一覧で子の行へ親(請求先)の項目を写す(ReadOyaIzonKoumoku): 取引口座のコードは 76 列に、口座名はその隣の 77 列に入る</summary>
+    <Fact>
+    Public Sub Parent_billing_fields_put_the_account_code_and_name_in_their_own_columns()
+        FK01.gcnnMain.RunSql("DELETE FROM M24_KOZA WHERE KAISYA_CD = '0001' AND KOZA_CD = 'T32'")
+        Try
+            Assert.True(FK01.gcnnMain.RunSql("INSERT INTO M24_KOZA (KAISYA_CD, KOZA_CD, KOZA_NM, INPMAN) VALUES ('0001', 'T32', N'テスト口座', '9999')") = Com01Def.Com01Err.Ok, FK01.gcnnMain.ErrorMessage)
+            Dim oya As CLS_M32_Toksk.gtypToksk = NewToksk("TM32P", "テスト親", MstDef.defKousin.Add)
+            oya.KOZA_CD = "T32"
+            Write(New List(Of CLS_M32_Toksk.gtypToksk) From {oya})
+            m_frm.spdMaster.ActiveSheet.RowCount = 1
+            Dim args() As Object = {"TM32P", 0, ""}
+            Assert.True(CInt(Invoke("ReadOyaIzonKoumoku", args)) = 0, CStr(args(2)))
+            Assert.Equal("T32", m_frm.spdMaster.ActiveSheet.Cells(0, 76).Text.Trim)
+            Assert.Equal("テスト口座", m_frm.spdMaster.ActiveSheet.Cells(0, 77).Text.Trim)
+        Finally
+            FK01.gcnnMain.RunSql("DELETE FROM M24_KOZA WHERE KAISYA_CD = '0001' AND KOZA_CD = 'T32'")
+        End Try
+    End Sub
+
     <Fact>
     Public Sub List_output_writes_the_customers_to_a_text_file()
         Write(New List(Of CLS_M32_Toksk.gtypToksk) From {NewToksk("TM32A", "テスト得意先A", MstDef.defKousin.Add),
