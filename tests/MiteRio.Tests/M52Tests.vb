@@ -191,6 +191,26 @@ Public Class M52Tests
         End Using
     End Sub
 
+    ''' <summary>初期値設定(FRM_M52_005): 通常品の初期値に保存した棚卸評価法・売上原価計算法が、LOT区分の行より先に読まれても表示される</summary>
+    <Fact>
+    Public Sub Initial_settings_show_the_saved_stock_and_cost_methods_of_a_normal_item()
+        FK01.gcnnMain.RunSql("DELETE FROM C15_UNYO WHERE KAISYA_CD = '0001' AND UNYO_KEY LIKE 'M52Def%'")
+        Try
+            For Each kv As String() In {New String() {"M52Def_TANA_HOU", "12"}, New String() {"M52Def_GENKA_HOU", "13"}, New String() {"M52Def_LOT_FL", "0"}}
+                Assert.True(FK01.gcnnMain.RunSql("INSERT INTO C15_UNYO (KAISYA_CD, UNYO_KEY, UNYO_VAL) VALUES ('0001', '" & kv(0) & "', '" & kv(1) & "')") = Com01Def.Com01Err.Ok, FK01.gcnnMain.ErrorMessage)
+            Next
+            Using d As New FRM_M52_005
+                d.Show()
+                Application.DoEvents()
+                Assert.True(d.radLotFl_Normal.Checked)
+                Assert.Equal("12", CStr(d.cboTanaHou.SelectedItem.Tag))
+                Assert.Equal("13", CStr(d.cboGenkaHou.SelectedItem.Tag))
+            End Using
+        Finally
+            FK01.gcnnMain.RunSql("DELETE FROM C15_UNYO WHERE KAISYA_CD = '0001' AND UNYO_KEY LIKE 'M52Def%'")
+        End Try
+    End Sub
+
     Private Function NewHin(ByVal PI_Cd As String, ByVal PI_Nm As String) As CLS_M52_Hin.gtypHin
         Dim typ As New CLS_M52_Hin.gtypHin
         typ.Initialize()
