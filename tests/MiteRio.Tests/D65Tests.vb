@@ -52,6 +52,7 @@ Public Class D65Tests
             FK01.gcnnMain.RunSql("DELETE FROM " & t & " WHERE KAISYA_CD = '0001' AND DATA_NO IN (SELECT DATA_NO FROM D65_KAKOU_HD WHERE KAISYA_CD = '0001' AND SIRSK_CD = 'TD65S' UNION SELECT DATA_NO FROM DR65_KAKOU_HD_LOG WHERE KAISYA_CD = '0001' AND SIRSK_CD = 'TD65S')")
         Next
         FK01.gcnnMain.RunSql("DELETE FROM DR65_KAKOU_HD_LOG WHERE KAISYA_CD = '0001' AND SIRSK_CD = 'TD65S'")
+        FK01.gcnnMain.RunSql("DELETE FROM D07_JYU_BD WHERE JDATA_NO = 99996501")
         FK01.gcnnMain.RunSql("DELETE FROM M42_SIRSK WHERE KAISYA_CD = '0001' AND SIRSK_CD = 'TD65S'")
         FK01.gcnnMain.RunSql("DELETE FROM M52_HIN WHERE KAISYA_CD = '0001' AND HIN_CD IN ('TD65Z', 'TD65P1', 'TD65P2')")
     End Sub
@@ -140,6 +141,25 @@ Public Class D65Tests
         Dim msg As String = ""
         Dim hd As New CLS_D65_Mac.gtypMacHd
         Assert.NotEqual(0, cls.GetOneDenpyo(99996599, hd, msg, False))
+    End Sub
+
+    <Fact>
+    Public Sub Reading_a_slip_ignores_order_lines_of_other_companies()
+        ' 受注明細(D07)は会社ごとに同じ受注データNo・明細連番を持つ。他社の受注明細で加工明細が増えないこと
+        Seed("INSERT INTO D07_JYU_BD (KAISYA_CD, JDATA_NO, JMEI_SEQ, LINE_NO) VALUES ('0001', 99996501, 1, 1), ('0002', 99996501, 1, 1)")
+        Dim cls As New CLS_D65_Mac(FK01.gcnnMain)
+        Dim msg As String = "", wrn As String = ""
+        Dim hdNew As CLS_D65_Mac.gtypMacHd = NewSlip()
+        Dim bd As CLS_D65_Mac.gtypMacBd = hdNew.DetailLines(0)
+        bd.JDATA_NO = 99996501
+        bd.JMEI_SEQ = 1
+        hdNew.DetailLines(0) = bd
+        Assert.True(cls.InsertOneDenpyo(hdNew, FK01.gcnnMain.GetSvrTime(), True, msg, wrn) = 0, msg)
+
+        Dim hdOld As New CLS_D65_Mac.gtypMacHd
+        Assert.True(cls.GetOneDenpyo(hdNew.DATA_NO, hdOld, msg, False) = 0, msg)
+        Assert.Equal(1, hdOld.DetailLines.Count)
+        Assert.Equal(99996501, hdOld.DetailLines(0).JDATA_NO)
     End Sub
 
     '---------------------------------------------------------------------------------------------
@@ -288,6 +308,26 @@ Public Class D65Tests
             Assert.Equal(0, Query("SELECT DATA_NO FROM D65_KAKOU_HD WHERE KAISYA_CD = '0001' AND DATA_NO = " & dataNo).Rows.Count)
             Assert.Equal(0, Query("SELECT DATA_NO FROM D67_KAKOU_BD WHERE KAISYA_CD = '0001' AND DATA_NO = " & dataNo).Rows.Count)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub Scrap_price_dialog_without_a_setting_row_opens_and_reports_the_failed_save()
+        ' 会社にｽｸﾗｯﾌﾟ単価の運用設定行がない: 画面は 0 で開き、OK は保存できないことを知らせて閉じない
+        Seed("DELETE FROM C15_UNYO WHERE KAISYA_CD = '0001' AND UNYO_KEY = 'SCRAP_JUR_GENTANKA'")
+        Try
+            AnswerNextMessageBox(DialogResult.OK)
+            Using f As New ScrapPriceSettingForm()
+                f.Show()
+                Application.DoEvents()
+                Assert.Equal(0D, CDec(f.txtScrapGentanka.Value))
+                f.txtScrapGentanka.Value = 1500D
+                AnswerNextMessageBox(DialogResult.OK)
+                CallForm(f, "btnOk_Click", Nothing, EventArgs.Empty)
+                Assert.NotEqual(DialogResult.OK, f.DialogResult)
+            End Using
+        Finally
+            FK01.gcnnMain.RunSql("INSERT INTO C15_UNYO (KAISYA_CD, PG_ID, TAN_CD, UNYO_KEY, UNYO_VAL, HENKO_OK, HYOJI_OK, KEY_NM, INPMAN) VALUES ('0001', '', '', 'SCRAP_JUR_GENTANKA', '0', 1, 1, N'スクラップ重量原単価', '9999')")
+        End Try
     End Sub
 
     <Fact>
