@@ -315,7 +315,6 @@ Public Class D65Tests
         ' 会社にｽｸﾗｯﾌﾟ単価の運用設定行がない: 画面は 0 で開き、OK は保存できないことを知らせて閉じない
         Seed("DELETE FROM C15_UNYO WHERE KAISYA_CD = '0001' AND UNYO_KEY = 'SCRAP_JUR_GENTANKA'")
         Try
-            AnswerNextMessageBox(DialogResult.OK)
             Using f As New ScrapPriceSettingForm()
                 f.Show()
                 Application.DoEvents()
