@@ -35,7 +35,7 @@ Partial Public Class FRM_M21_001
         Dim blnCodeErrChk As Boolean
         Dim blnNameErrChk As Boolean
         Dim lstNewKey As New List(Of String)
-        Dim lngReselt As Integer = -255
+        Dim lngResult As Integer = -255
 
         Try
             With Me.spdMaster.ActiveSheet
@@ -128,12 +128,12 @@ Partial Public Class FRM_M21_001
                 Next
             End With
 
-            ' Reached only when every row passed. Any error leaves lngReselt at -255.
-            lngReselt = 0
+            ' Reached only when every row passed. Any error leaves lngResult at -255.
+            lngResult = 0
 
             GoTo FncErrCheckTiku_End
 
-' Every GoTo to this label leaves lngReselt at -255. Control falls through to Finally, which
+' Every GoTo to this label leaves lngResult at -255. Control falls through to Finally, which
 ' focuses the cell and shows the message, and then on to the Return below.
 FncErrCheckTiku_Err:
 
@@ -178,7 +178,7 @@ FncErrCheckTiku_Err:
 FncErrCheckTiku_End:
 
         ' 0 means every checked row passed. -255 means a row failed or an exception was raised.
-        Return lngReselt 'エラーチェック終了
+        Return lngResult 'エラーチェック終了
 
     End Function
 
@@ -199,7 +199,7 @@ FncErrCheckTiku_End:
         Dim blnCodeErrChk As Boolean
         Dim blnNameErrChk As Boolean
         Dim lstNewKey As New List(Of String)
-        Dim lngReselt As Integer = -255
+        Dim lngResult As Integer = -255
 
         Try
             With Me.spdMaster.ActiveSheet
@@ -277,7 +277,7 @@ FncErrCheckTiku_End:
                 Next
             End With
 
-            lngReselt = 0
+            lngResult = 0
 
             GoTo FncErrCheckTani_End
 
@@ -316,7 +316,7 @@ FncErrCheckTani_Err:
 
 FncErrCheckTani_End:
 
-        Return lngReselt 'エラーチェック終了
+        Return lngResult 'エラーチェック終了
 
 
     End Function
@@ -337,7 +337,7 @@ FncErrCheckTani_End:
         Dim blnCodeErrChk As Boolean
         Dim blnNameErrChk As Boolean
         Dim lstNewKey As New List(Of String)
-        Dim lngReselt As Integer = -255
+        Dim lngResult As Integer = -255
 
         Try
             With Me.spdMaster.ActiveSheet
@@ -411,7 +411,7 @@ FncErrCheckTani_End:
                 Next
             End With
 
-            lngReselt = 0
+            lngResult = 0
 
             GoTo FncErrCheckKeisyo_End
 
@@ -450,7 +450,7 @@ FncErrCheckKeisyo_Err:
 
 FncErrCheckKeisyo_End:
 
-        Return lngReselt 'エラーチェック終了
+        Return lngResult 'エラーチェック終了
 
 
     End Function
@@ -471,7 +471,7 @@ FncErrCheckKeisyo_End:
         Dim blnCodeErrChk As Boolean
         Dim blnNameErrChk As Boolean
         Dim lstNewKey As New List(Of String)
-        Dim lngReselt As Integer = -255
+        Dim lngResult As Integer = -255
         ' One list per default category. A second entry for the same category is the error.
         Dim lstHouhou As New List(Of Integer)
         Dim lstNounyu As New List(Of Integer)
@@ -592,7 +592,7 @@ FncErrCheckKeisyo_End:
                 Next
             End With
 
-            lngReselt = 0
+            lngResult = 0
 
             GoTo FncErrCheckMitTeki_End
 
@@ -631,7 +631,7 @@ FncErrCheckMitTeki_Err:
 
 FncErrCheckMitTeki_End:
 
-        Return lngReselt 'エラーチェック終了
+        Return lngResult 'エラーチェック終了
 
 
     End Function
@@ -652,7 +652,7 @@ FncErrCheckMitTeki_End:
         Dim blnCodeErrChk As Boolean
         Dim blnNameErrChk As Boolean
         Dim lstNewKey As New List(Of String)
-        Dim lngReselt As Integer = -255
+        Dim lngResult As Integer = -255
 
         Try
             With Me.spdMaster.ActiveSheet
@@ -728,7 +728,7 @@ FncErrCheckMitTeki_End:
                 Next
             End With
 
-            lngReselt = 0
+            lngResult = 0
 
             GoTo FncErrCheckTekiyou_End
 
@@ -767,7 +767,7 @@ FncErrCheckTekiyou_Err:
 
 FncErrCheckTekiyou_End:
 
-        Return lngReselt 'エラーチェック終了
+        Return lngResult 'エラーチェック終了
 
 
     End Function
@@ -788,7 +788,7 @@ FncErrCheckTekiyou_End:
         Dim blnCodeErrChk As Boolean
         Dim blnNameErrChk As Boolean
         Dim lstNewKey As New List(Of String)
-        Dim lngReselt As Integer = -255
+        Dim lngResult As Integer = -255
 
         Try
             With Me.spdMaster.ActiveSheet
@@ -864,7 +864,7 @@ FncErrCheckTekiyou_End:
                 Next
             End With
 
-            lngReselt = 0
+            lngResult = 0
 
             GoTo FncErrCheckKousyu_End
 
@@ -903,7 +903,7 @@ FncErrCheckKousyu_Err:
 
 FncErrCheckKousyu_End:
 
-        Return lngReselt 'エラーチェック終了
+        Return lngResult 'エラーチェック終了
 
 
     End Function
