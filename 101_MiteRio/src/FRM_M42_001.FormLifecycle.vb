@@ -262,9 +262,9 @@ Partial Public Class FRM_M42_001
             miOther.Text = "その他(&O)"
             Me.titleMenu.Items.Add(miOther)
 
-            Dim miDefalut As New ToolStripMenuItem
-            miDefalut.Text = "初期値設定(&D)"
-            miOther.DropDownItems.Add(miDefalut)
+            Dim miDefault As New ToolStripMenuItem
+            miDefault.Text = "初期値設定(&D)"
+            miOther.DropDownItems.Add(miDefault)
 
             '各メニューの子メニューへイベント追加
             For i As Integer = 0 To Me.titleMenu.Items.Count - 1
