@@ -525,7 +525,7 @@ Public Class FRM_M52_002
         Me.txtDesignPageRow.Value = C_XLS_ROW_PAGE
     End Sub
     '保存
-    Private Sub btnDesignTekiyou_Click(sender As Object, e As System.EventArgs) Handles btnDesignHozon.Click
+    Private Sub btnDesignHozon_Click(sender As Object, e As System.EventArgs) Handles btnDesignHozon.Click
         ' The fields are updated before the INI file is written, so the next preview or print in
         ' this session uses the new layout without reopening the dialog.
         m_DesignSheetNm = Trim(Me.txtDesignSheetNm.Text)
