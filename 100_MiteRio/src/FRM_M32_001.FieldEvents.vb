@@ -482,7 +482,7 @@ Partial Public Class FRM_M32_001
     ''' The short name is filled only while blank. In add mode the Yayoi sub-account is overwritten
     ''' on every validation of the name.
     ''' </summary>
-    Private Sub txtKobetuNm1_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtNm1.Validated
+    Private Sub txtNm1_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtNm1.Validated
         '自動取得項目設定処理
         '
         '【名称】⇒【略称】
