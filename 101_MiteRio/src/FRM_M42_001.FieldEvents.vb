@@ -429,7 +429,7 @@ Partial Public Class FRM_M42_001
     '　概要:
     '　備考：
     '******************************************************************************
-    Private Sub txtKobetuNm1_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtNm1.Validated
+    Private Sub txtNm1_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtNm1.Validated
         ' A blank short name defaults to the full name; an entered short name is kept.
         If Trim(txtRm.Text) = "" Then
             txtRm.Text = txtNm1.Text
