@@ -438,7 +438,7 @@ Partial Public Class FRM_M52_001
             Me.Cursor = Cursors.Default
         End Try
     End Sub
-    Private Sub txtKobetuNm1_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtNm1.Validated
+    Private Sub txtNm1_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtNm1.Validated
 
         ' The short name defaults to the first name only while it is blank. A value the user
         ' already entered is kept.
