@@ -90,7 +90,7 @@ Partial Public Class FRM_FK02_001
             com01Err = FK01.gcnnMain.ExecuteAdapter(strWork1, m_ds, "")
             ' Zero and Inv both count as success; any other code sets the message. Return still
             ' runs Finally, which shows it.
-            If com01Err <> 0 And com01Err <> Com01Def.Com01Err.Inv Then
+            If com01Err <> Com01Def.Com01Err.Ok And com01Err <> Com01Def.Com01Err.Inv Then
                 strErr = "納入先マスタの読み込みに失敗しました。"
                 Return
             End If
@@ -182,7 +182,7 @@ Partial Public Class FRM_FK02_001
 
 
             com01Err = FK01.gcnnMain.ExecuteAdapter(strWork1, m_ds, "")
-            If com01Err <> 0 And com01Err <> Com01Def.Com01Err.Inv Then
+            If com01Err <> Com01Def.Com01Err.Ok And com01Err <> Com01Def.Com01Err.Inv Then
                 strErr = "直送先マスタの読み込みに失敗しました。"
                 Return
             End If
@@ -256,7 +256,7 @@ Partial Public Class FRM_FK02_001
             strWork1 &= "ORDER BY US.UNSOU_CD "
 
             com01Err = FK01.gcnnMain.ExecuteAdapter(strWork1, m_ds, "")
-            If com01Err <> 0 And com01Err <> Com01Def.Com01Err.Inv Then
+            If com01Err <> Com01Def.Com01Err.Ok And com01Err <> Com01Def.Com01Err.Inv Then
                 strErr = "運送会社マスタの読み込みに失敗しました。"
                 Return
             End If
@@ -335,7 +335,7 @@ Partial Public Class FRM_FK02_001
 
 
             com01Err = FK01.gcnnMain.ExecuteAdapter(strWork1, m_ds, "")
-            If com01Err <> 0 And com01Err <> Com01Def.Com01Err.Inv Then
+            If com01Err <> Com01Def.Com01Err.Ok And com01Err <> Com01Def.Com01Err.Inv Then
                 strErr = "送付元マスタの読み込みに失敗しました。"
                 Return
             End If
@@ -586,7 +586,7 @@ Partial Public Class FRM_FK02_001
                 m_ds.Tables.Add(resultTable)
             Else
                 com01Err = FK01.gcnnMain.ExecuteAdapter(strWork1, m_ds, "")
-                If com01Err <> 0 And com01Err <> Com01Def.Com01Err.Inv Then
+                If com01Err <> Com01Def.Com01Err.Ok And com01Err <> Com01Def.Com01Err.Inv Then
                     strErr = "商品マスタの読み込みに失敗しました。"
                     Return
                 End If
@@ -655,7 +655,7 @@ Partial Public Class FRM_FK02_001
             strWork1 &= "ORDER BY TY.TEKI_CD "
 
             com01Err = FK01.gcnnMain.ExecuteAdapter(strWork1, m_ds, "")
-            If com01Err <> 0 And com01Err <> Com01Def.Com01Err.Inv Then
+            If com01Err <> Com01Def.Com01Err.Ok And com01Err <> Com01Def.Com01Err.Inv Then
                 strErr = "摘要マスタの読み込みに失敗しました。"
                 Return
             End If
@@ -736,7 +736,7 @@ Partial Public Class FRM_FK02_001
 
 
             com01Err = FK01.gcnnMain.ExecuteAdapter(strWork1, m_ds, "")
-            If com01Err <> 0 And com01Err <> Com01Def.Com01Err.Inv Then
+            If com01Err <> Com01Def.Com01Err.Ok And com01Err <> Com01Def.Com01Err.Inv Then
                 strErr = "口座マスタの読み込みに失敗しました。"
                 Return
             End If
