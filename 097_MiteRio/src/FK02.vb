@@ -4121,7 +4121,7 @@ Public Module FK02
 
                 w_dtSet = New DataSet
                 w_RtnSQL = gcnnMain.ExecuteAdapter(w_Sql, w_dtSet, "")
-                If w_RtnSQL <> 0 Then
+                If w_RtnSQL <> Com01Def.Com01Err.Ok Then
                     If w_RtnSQL = Com01Def.Com01Err.Inv Then
                         w_RtnCode = 15
                         Exit Try
@@ -4338,7 +4338,7 @@ Public Module FK02
             Else
                 w_dtSet = New DataSet
                 w_RtnSQL = gcnnMain.ExecuteAdapter(w_Sql, w_dtSet, "")
-                If w_RtnSQL <> 0 Then
+                If w_RtnSQL <> Com01Def.Com01Err.Ok Then
                     If w_RtnSQL = Com01Def.Com01Err.Inv Then
                         w_RtnCode = 15
                         Exit Try
