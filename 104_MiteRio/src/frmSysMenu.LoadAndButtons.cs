@@ -187,7 +187,7 @@ namespace MiteRio
 				TsutiKousin();
 			}
 			catch (Exception ex) {
-				strErrMsg = ((Exception)ex).Message + ("\r\n" + "\r\n" + new System.Diagnostics.StackTrace().GetFrame(0).GetMethod().ReflectedType + "\r\n" + new System.Diagnostics.StackTrace().GetFrame(0).GetMethod().Name);
+				strErrMsg = ex.Message + ("\r\n" + "\r\n" + new System.Diagnostics.StackTrace().GetFrame(0).GetMethod().ReflectedType + "\r\n" + new System.Diagnostics.StackTrace().GetFrame(0).GetMethod().Name);
 			}
 			finally {
 				// The early returns above still reach this finally, so a message set by a failed
@@ -226,7 +226,7 @@ namespace MiteRio
 				Login_InitButton = 0;
 			}
 			catch (Exception ex) {
-				PO_ErrMsg = ((Exception)ex).Message + ("\r\n" + "\r\n" + new System.Diagnostics.StackTrace().GetFrame(0).GetMethod().ReflectedType + "\r\n" + new System.Diagnostics.StackTrace().GetFrame(0).GetMethod().Name);
+				PO_ErrMsg = ex.Message + ("\r\n" + "\r\n" + new System.Diagnostics.StackTrace().GetFrame(0).GetMethod().ReflectedType + "\r\n" + new System.Diagnostics.StackTrace().GetFrame(0).GetMethod().Name);
 			}
 
 			return Login_InitButton;
@@ -304,7 +304,7 @@ namespace MiteRio
 				SetSyoriBtn = 0;
 			}
 			catch (Exception ex) {
-				PO_ErrMsg = ((Exception)ex).Message + ("\r\n" + "\r\n" + new System.Diagnostics.StackTrace().GetFrame(0).GetMethod().ReflectedType + "\r\n" + new System.Diagnostics.StackTrace().GetFrame(0).GetMethod().Name);
+				PO_ErrMsg = ex.Message + ("\r\n" + "\r\n" + new System.Diagnostics.StackTrace().GetFrame(0).GetMethod().ReflectedType + "\r\n" + new System.Diagnostics.StackTrace().GetFrame(0).GetMethod().Name);
 			}
 
 			return SetSyoriBtn;
@@ -432,7 +432,7 @@ namespace MiteRio
 				SetSyoriBtn_Saiki = 0;
 			}
 			catch (Exception ex) {
-				PO_ErrMsg = ((Exception)ex).Message + ("\r\n" + "\r\n" + new System.Diagnostics.StackTrace().GetFrame(0).GetMethod().ReflectedType + "\r\n" + new System.Diagnostics.StackTrace().GetFrame(0).GetMethod().Name);
+				PO_ErrMsg = ex.Message + ("\r\n" + "\r\n" + new System.Diagnostics.StackTrace().GetFrame(0).GetMethod().ReflectedType + "\r\n" + new System.Diagnostics.StackTrace().GetFrame(0).GetMethod().Name);
 			}
 
 			return SetSyoriBtn_Saiki;
@@ -566,7 +566,7 @@ namespace MiteRio
 				bgWorker.RunWorkerAsync();
 			}
 			catch (Exception ex) {
-				strErrMsg = ((Exception)ex).Message + ("\r\n" + "\r\n" + new System.Diagnostics.StackTrace().GetFrame(0).GetMethod().ReflectedType + "\r\n" + new System.Diagnostics.StackTrace().GetFrame(0).GetMethod().Name);
+				strErrMsg = ex.Message + ("\r\n" + "\r\n" + new System.Diagnostics.StackTrace().GetFrame(0).GetMethod().ReflectedType + "\r\n" + new System.Diagnostics.StackTrace().GetFrame(0).GetMethod().Name);
 			}
 			finally {
 				if (strErrMsg != "") {
@@ -598,7 +598,7 @@ namespace MiteRio
 			catch (Exception ex) {
 				this.Enabled = true;
 				this.Cursor = Cursors.Default;
-				strErrMSg = ((Exception)ex).Message + ("\r\n" + "\r\n" + new System.Diagnostics.StackTrace().GetFrame(0).GetMethod().ReflectedType + "\r\n" + new System.Diagnostics.StackTrace().GetFrame(0).GetMethod().Name);
+				strErrMSg = ex.Message + ("\r\n" + "\r\n" + new System.Diagnostics.StackTrace().GetFrame(0).GetMethod().ReflectedType + "\r\n" + new System.Diagnostics.StackTrace().GetFrame(0).GetMethod().Name);
 			}
 			finally {
 				if (strErrMSg != "") {
@@ -654,7 +654,7 @@ namespace MiteRio
 			catch (Exception ex) {
 				this.Enabled = true;
 				this.Cursor = Cursors.Default;
-				strErrMsg = ((Exception)ex).Message + ("\r\n" + "\r\n" + new System.Diagnostics.StackTrace().GetFrame(0).GetMethod().ReflectedType + "\r\n" + new System.Diagnostics.StackTrace().GetFrame(0).GetMethod().Name);
+				strErrMsg = ex.Message + ("\r\n" + "\r\n" + new System.Diagnostics.StackTrace().GetFrame(0).GetMethod().ReflectedType + "\r\n" + new System.Diagnostics.StackTrace().GetFrame(0).GetMethod().Name);
 			}
 			finally {
 				if (strErrMsg != "") {
