@@ -590,7 +590,7 @@ namespace MiteRio
 
 		private void btnEnd_Click(object sender, EventArgs e)
 		{
-			string strErrMSg = "";
+			string strErrMsg = "";
 
 			try {
 				this.Close();
@@ -598,11 +598,11 @@ namespace MiteRio
 			catch (Exception ex) {
 				this.Enabled = true;
 				this.Cursor = Cursors.Default;
-				strErrMSg = ex.Message + ("\r\n" + "\r\n" + new System.Diagnostics.StackTrace().GetFrame(0).GetMethod().ReflectedType + "\r\n" + new System.Diagnostics.StackTrace().GetFrame(0).GetMethod().Name);
+				strErrMsg = ex.Message + ("\r\n" + "\r\n" + new System.Diagnostics.StackTrace().GetFrame(0).GetMethod().ReflectedType + "\r\n" + new System.Diagnostics.StackTrace().GetFrame(0).GetMethod().Name);
 			}
 			finally {
-				if (strErrMSg != "") {
-					System.Windows.Forms.MessageBox.Show(strErrMSg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Warning);
+				if (strErrMsg != "") {
+					System.Windows.Forms.MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Warning);
 				}
 			}
 		}
