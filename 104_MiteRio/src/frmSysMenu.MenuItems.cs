@@ -751,11 +751,11 @@ namespace MiteRio
 					// A second check by process: only a process whose main module path equals the
 					// expected full path is activated, so a same-named executable from another
 					// folder is ignored.
-					var abc = Process.GetProcessesByName(strEXE_NM.Replace(".exe", ""));
-					for (var i = 0; i < abc.Length; i++)
+					var procs = Process.GetProcessesByName(strEXE_NM.Replace(".exe", ""));
+					for (var i = 0; i < procs.Length; i++)
 					{
 						// 検出された各プロセス
-						var proc = abc[i];
+						var proc = procs[i];
 						// プロセスからＥＸＥ名称のフルパスを取得
 						string targetPath;
 						try
