@@ -251,14 +251,14 @@ namespace MiteRio
 				//基本
 				for (int i = 0; i <= this.TabMenu.TabPages.Count - 1; i++) {
 					objTab = this.TabMenu.TabPages[i];
-					Control argPI_conteiner = objTab;
-					SetSyoriBtn_Saiki(ref argPI_conteiner, ref PO_ErrMsg);
+					Control argPI_container = objTab;
+					SetSyoriBtn_Saiki(ref argPI_container, ref PO_ErrMsg);
 				}
 				//帳票
 				for (int i = 0; i <= this.TabTyouhyou.TabPages.Count - 1; i++) {
 					objTab = this.TabTyouhyou.TabPages[i];
-					Control argPI_conteiner1 = objTab;
-					SetSyoriBtn_Saiki(ref argPI_conteiner1, ref PO_ErrMsg);
+					Control argPI_container1 = objTab;
+					SetSyoriBtn_Saiki(ref argPI_container1, ref PO_ErrMsg);
 				}
 				//ToolStrip 帳票
 				foreach (ToolStripMenuItem item in 帳票ToolStripMenuItem.DropDownItems) {
@@ -272,8 +272,8 @@ namespace MiteRio
 						c.Tag = item.DropDownItems[i].Tag;
 						c.Text = item.DropDownItems[i].Text;
 						obj.Controls.Add(c);
-						Control argPI_conteiner2 = obj;
-						SetSyoriBtn_Saiki(ref argPI_conteiner2, ref PO_ErrMsg);
+						Control argPI_container2 = obj;
+						SetSyoriBtn_Saiki(ref argPI_container2, ref PO_ErrMsg);
 
 						item.DropDownItems[i].Tag = c.Tag;
 						item.DropDownItems[i].Visible = c.Visible;
@@ -310,7 +310,7 @@ namespace MiteRio
 			return SetSyoriBtn;
 		}
 
-		private int SetSyoriBtn_Saiki(ref Control PI_conteiner, ref string PO_ErrMsg)
+		private int SetSyoriBtn_Saiki(ref Control PI_container, ref string PO_ErrMsg)
 		{
 			Control c;
 			string strPGID;
@@ -322,13 +322,13 @@ namespace MiteRio
 
 				// Panels and GroupBoxes are walked recursively, so buttons nested at any depth are
 				// covered. Every other control is treated as a program button keyed by its Tag.
-				for (int i = 0; i <= PI_conteiner.Controls.Count - 1; i++) {
-					if (PI_conteiner.Controls[i] is Panel || PI_conteiner.Controls[i] is GroupBox) {
-						Control argPI_conteiner = PI_conteiner.Controls[i];
-						this.SetSyoriBtn_Saiki(ref argPI_conteiner, ref PO_ErrMsg);
+				for (int i = 0; i <= PI_container.Controls.Count - 1; i++) {
+					if (PI_container.Controls[i] is Panel || PI_container.Controls[i] is GroupBox) {
+						Control argPI_container = PI_container.Controls[i];
+						this.SetSyoriBtn_Saiki(ref argPI_container, ref PO_ErrMsg);
 					}
 					else {
-						c = PI_conteiner.Controls[i];
+						c = PI_container.Controls[i];
 						strPGID = Conversions.ToString(c.Tag);
 
 						//会計ソフトに応じて設定するプログラムを変更
