@@ -66,7 +66,7 @@ Public Class FRM_COM01_001
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Protected Sub FRM_FK01_001_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Protected Sub FRM_COM01_001_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         ' KeyPreview is set on the form, so this runs before the active control sees the key.
         Dim blnDroppedDown As Boolean = False
         If Me.ActiveControl IsNot Nothing Then blnDroppedDown = GetCustomControlIsDroppedDown(Me.ActiveControl)
