@@ -192,7 +192,7 @@ Public Class FRM_COM01_001
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Protected Sub btnFnction_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnF5.Click, btnF6.Click, btnF7.Click, btnF8.Click, btnF9.Click, btnF10.Click, btnF11.Click, btnF12.Click
+    Protected Sub btnFunction_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnF5.Click, btnF6.Click, btnF7.Click, btnF8.Click, btnF9.Click, btnF10.Click, btnF11.Click, btnF12.Click
 
         ' Dispatch is by control name, so renaming a button silently stops its click action.
         Select Case CType(sender, Button).Name
