@@ -605,7 +605,7 @@ Partial Public Class FRM_M42_001
     '　概要:
     '　備考：
     '******************************************************************************
-    Private Sub radSiyoOn_CheckedChanged(sender As Object, e As EventArgs) _
+    Private Sub radSime_CheckedChanged(sender As Object, e As EventArgs) _
       Handles radSimeTudo.CheckedChanged, radSimeTuki.CheckedChanged, radSimeSyu.CheckedChanged
 
         ' Switching closing type raises CheckedChanged on both the old and the new button. Both
