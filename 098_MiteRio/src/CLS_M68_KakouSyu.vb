@@ -334,7 +334,6 @@ Public Class CLS_M68_KakouSyu
         Dim RtCode As Com01Err
         Dim lblnTran As Boolean = False
         Dim lstrSql As String
-        Dim FincRet As Integer
 
         FncInsert = -255
         Try
