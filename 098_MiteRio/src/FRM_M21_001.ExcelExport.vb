@@ -480,7 +480,7 @@ Partial Class FRM_M21_001
 
             'エクセル出力
             '========================================================================================
-            '   EPPluse
+            '   EPPlus
             '========================================================================================
             objEPlus = New System.IO.FileInfo(PI_FileNm)
             ' The old file is removed so the package starts from a new workbook rather than
