@@ -374,35 +374,35 @@ Partial Public Class FRM_M52_001
     ''' fills two cells, 24 and 25. Columns not listed get nothing written.
     ''' </summary>
     Private Sub txtItiranMstCd_SansyoSelected(ByRef sender As Object, Cd As String) Handles txtItiranMstCd.SansyoSelected
-        Dim sj As FarPoint.Win.Spread.SheetView = Me.spdMaster.ActiveSheet
+        Dim sheet As FarPoint.Win.Spread.SheetView = Me.spdMaster.ActiveSheet
 
         Select Case m_curCol
             Case 19
-                sj.Cells(m_curRow, 20).Text = txtItiranMstCd.m_Nm1
+                sheet.Cells(m_curRow, 20).Text = txtItiranMstCd.m_Nm1
             Case 21
-                sj.Cells(m_curRow, 22).Text = txtItiranMstCd.m_Nm1
+                sheet.Cells(m_curRow, 22).Text = txtItiranMstCd.m_Nm1
             Case 23
-                sj.Cells(m_curRow, 24).Text = txtItiranMstCd.m_Nm1
-                sj.Cells(m_curRow, 25).Text = txtItiranMstCd.m_Nm2
+                sheet.Cells(m_curRow, 24).Text = txtItiranMstCd.m_Nm1
+                sheet.Cells(m_curRow, 25).Text = txtItiranMstCd.m_Nm2
             Case 34
-                sj.Cells(m_curRow, 35).Text = txtItiranMstCd.m_Rm
+                sheet.Cells(m_curRow, 35).Text = txtItiranMstCd.m_Rm
             Case 36
-                sj.Cells(m_curRow, 37).Text = txtItiranMstCd.m_Rm
+                sheet.Cells(m_curRow, 37).Text = txtItiranMstCd.m_Rm
             Case 38
-                sj.Cells(m_curRow, 39).Text = txtItiranMstCd.m_Rm
+                sheet.Cells(m_curRow, 39).Text = txtItiranMstCd.m_Rm
             Case 40
-                sj.Cells(m_curRow, 41).Text = txtItiranMstCd.m_Rm
+                sheet.Cells(m_curRow, 41).Text = txtItiranMstCd.m_Rm
             Case 42
-                sj.Cells(m_curRow, 43).Text = txtItiranMstCd.m_Rm
+                sheet.Cells(m_curRow, 43).Text = txtItiranMstCd.m_Rm
             Case 44
-                sj.Cells(m_curRow, 45).Text = txtItiranMstCd.m_Rm
+                sheet.Cells(m_curRow, 45).Text = txtItiranMstCd.m_Rm
             Case 88
-                sj.Cells(m_curRow, 89).Text = txtItiranMstCd.m_Rm
+                sheet.Cells(m_curRow, 89).Text = txtItiranMstCd.m_Rm
             Case 90
-                sj.Cells(m_curRow, 91).Text = txtItiranMstCd.m_Rm
+                sheet.Cells(m_curRow, 91).Text = txtItiranMstCd.m_Rm
         End Select
 
-        sj = Nothing
+        sheet = Nothing
     End Sub
 
     ''' <summary>
