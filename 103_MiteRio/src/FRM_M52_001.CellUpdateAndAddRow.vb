@@ -233,7 +233,7 @@ Partial Public Class FRM_M52_001
             ' The business unit is taken from the list's current combo selection. Each code/name
             ' pair below is written with the code first and the name looked up from that code.
             shSpd.Cells(sRow, 32).Text = CStr(Me.cboItiranJigyou.SelectedItem.Tag)
-            shSpd.Cells(sRow, 33).Text = CStr(Me.cboItiranJigyou.SelectedItem.Text)
+            shSpd.Cells(sRow, 33).Text = Me.cboItiranJigyou.SelectedItem.Text
 
             Dim cd As String = ""
 
