@@ -2408,7 +2408,7 @@ ExitRoutine:
                             ' stops the import, so it is never cached.
                             If WORK2.IndexOf(M_SoukoHin.SOUKO_CD.Trim()) = -1 Then
                                 Select Case m_clsSouko.GetOneSouko(M_SoukoHin.SOUKO_CD, M_SoukoData, PO_ErrMsg, MstDef.defFindSiyoKbn.All)
-                                    Case 0
+                                    Case Com01Def.Com01Err.Ok
                                         WORK2.Add(M_SoukoHin.SOUKO_CD)
 
                                     ' Com01Err.Inv (what GetOneSouko returns for a missing code) is handled as
@@ -2440,11 +2440,11 @@ ExitRoutine:
                             If WORK.IndexOf(M_SoukoHin.HIN_CD.Trim()) = -1 Then
                                 Select Case m_clsHin.GetOneHin(M_SoukoHin.HIN_CD, M_HinData, PO_ErrMsg, MstDef.defFindSiyoKbn.All)
 
-                                    Case 0
+                                    Case Com01Def.Com01Err.Ok
                                         ' この商品コードはチェックの必要がないとマーク
                                         WORK.Add(M_SoukoHin.HIN_CD)
 
-                                    Case 15
+                                    Case Com01Def.Com01Err.Inv
                                         PO_ErrMsg = M_KenSuu & "行目" & " の商品コードが商品マスタに登録されていません"
                                         Exit Try
 
