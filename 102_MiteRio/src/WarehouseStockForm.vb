@@ -2627,7 +2627,7 @@ ExitRoutine:
                     ' The suggestion list is rebuilt from scratch on each call.
                     txtItiranHinCd.AutoCompleteCustomSource.Clear()
                     For iData As Integer = 0 To M_ADOWriteDS.Tables(0).Rows.Count - 1
-                        txtItiranHinCd.AutoCompleteCustomSource.Add(CStr(M_ADOWriteDS.Tables(0).Rows(iData).Item("HIN_CD")).ToString)
+                        txtItiranHinCd.AutoCompleteCustomSource.Add(CStr(M_ADOWriteDS.Tables(0).Rows(iData).Item("HIN_CD")))
                     Next iData
                 Case Com01Def.Com01Err.Inv
                     M_Ret = 15
