@@ -1021,7 +1021,7 @@ ExitRoutine:
 
         '------------------------------------------------------------
         Dim M_ErrMsg As String = ""
-        Dim M_IsChangeed As Boolean = False
+        Dim M_IsChanged As Boolean = False
         '------------------------------------------------------------
         Try
 
@@ -1042,7 +1042,7 @@ ExitRoutine:
                     ' "1,234" and editor text "1234" therefore count as unchanged and do not mark
                     ' the row.
                     If Replace(Trim(.Cells(m_curRow, m_curCol).Text), ",", "") <> Trim(m_curEditor.Text) Then
-                        M_IsChangeed = True
+                        M_IsChanged = True
                         .Cells(m_curRow, m_curCol).Text = Trim(m_curEditor.Text)
                     End If
 
@@ -1050,7 +1050,7 @@ ExitRoutine:
                     ' The date editor holds the digits without slashes. Com06_DayFmt formats the
                     ' value back before it is stored in the cell.
                     If Replace(Trim(.Cells(m_curRow, m_curCol).Text), "/", "") <> Trim(m_curEditor.Text) Then
-                        M_IsChangeed = True
+                        M_IsChanged = True
                         .Cells(m_curRow, m_curCol).Text = Com06_DayFmt(Trim(m_curEditor.Text))
                     End If
 
@@ -1063,7 +1063,7 @@ ExitRoutine:
 
                     If Trim(.Cells(m_curRow, m_curCol).Text) <> Trim(m_curEditor.Text) Then
 
-                        M_IsChangeed = True
+                        M_IsChanged = True
                         .Cells(m_curRow, m_curCol).Text = Trim(m_curEditor.Text)
                     End If
 
@@ -1075,7 +1075,7 @@ ExitRoutine:
                     End If
                 End If
 
-                If M_IsChangeed = True Then
+                If M_IsChanged = True Then
 
                     ' HenkoFlg "1" is what KousinSoukoHin reads to send an update for a saved row.
                     ' The header colour shows the row as edited.
