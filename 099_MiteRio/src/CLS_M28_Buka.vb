@@ -49,7 +49,7 @@ Public Class CLS_M28_Buka
         Dim strSql As String
 
         Dim ds As DataSet = Nothing
-        Dim SerchData As gtypBuka = New gtypBuka
+        Dim SearchData As gtypBuka = New gtypBuka
 
         ' Results: 0 means rows were found, 15 means none matched, and -255 means a failure with
         ' the message in PO_ErrMsg.
@@ -82,10 +82,10 @@ Public Class CLS_M28_Buka
             '一覧の設定
             For nLoop As Integer = 0 To ds.Tables(0).Rows.Count - 1
                 'DatasetからCLS_M28_Buka.gtypBukaに変換する
-                SetToStruct(ds.Tables(0).Rows(nLoop), SerchData)
-                ' gtypBuka is a structure, so Add stores a copy. Reusing SerchData for the next
+                SetToStruct(ds.Tables(0).Rows(nLoop), SearchData)
+                ' gtypBuka is a structure, so Add stores a copy. Reusing SearchData for the next
                 ' row does not change entries already added.
-                PO_DataList.Add(SerchData)
+                PO_DataList.Add(SearchData)
             Next
 
             ds.Dispose()
