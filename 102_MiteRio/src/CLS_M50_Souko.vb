@@ -676,7 +676,7 @@ INCH_END:
         Dim blnBegan As Boolean = False
         Dim OutParam As Com01Def.Com01Err
         Dim strSQL As String
-        Dim intReckCounter As Integer
+        Dim intRecCounter As Integer
         Dim intLockStatus As Integer
 
 
@@ -729,7 +729,7 @@ INCH_END:
             strSQL &= " SOUKO_CD = '" & EscapeSql(PI_UpdStruct.Code) & "' AND "
             strSQL &= " KAISYA_CD = '" & EscapeSql(FK01.gstrKaiCd) & "' "
 
-            OutParam = Database.RunSql(strSQL, intReckCounter)
+            OutParam = Database.RunSql(strSQL, intRecCounter)
             '排他ロックエラー
             If OutParam = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他の端末または他の処理で処理中のため、更新処理ができませんでした。"
@@ -742,7 +742,7 @@ INCH_END:
                 PO_ErrMsg &= "(倉庫マスタ　倉庫コード[" & PI_UpdStruct.Code & "])"
                 GoTo INCH_END
                 '更新データがない
-            ElseIf intReckCounter <> 1 Then
+            ElseIf intRecCounter <> 1 Then
                 PO_ErrMsg = "更新データがありませんでした。"
                 PO_ErrMsg &= "(倉庫マスタ　倉庫コード[" & PI_UpdStruct.Code & "])"
                 GoTo INCH_END
