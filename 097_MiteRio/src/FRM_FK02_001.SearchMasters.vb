@@ -560,10 +560,10 @@ Partial Public Class FRM_FK02_001
                 ' to the old table.
                 resultTable = m_ds.Tables(0).Clone
 
-                Dim findedRows() As DataRow
+                Dim foundRows() As DataRow
                 Select Case m_SortHin
                     Case enmHinSort.Km
-                        findedRows = m_ds.Tables(0).Select(strWhereResult, "HIN_KM ASC")
+                        foundRows = m_ds.Tables(0).Select(strWhereResult, "HIN_KM ASC")
                     Case enmHinSort.BnrSunpou
                         ' This path follows cboSortBnrSunpou like the SQL path, falling back to
                         ' HIN_BNR_CD1 when no category in range is selected.
@@ -571,13 +571,13 @@ Partial Public Class FRM_FK02_001
                         If cboSortBnrSunpou.SelectedIndex >= 1 And cboSortBnrSunpou.SelectedIndex <= 5 Then
                             strBnrCol = "HIN_BNR_CD" & (cboSortBnrSunpou.SelectedIndex + 1)
                         End If
-                        findedRows = m_ds.Tables(0).Select(strWhereResult, strBnrCol & ", SUNPOU_1, SUNPOU_2, SUNPOU_3, SUNPOU_4 ASC")
+                        foundRows = m_ds.Tables(0).Select(strWhereResult, strBnrCol & ", SUNPOU_1, SUNPOU_2, SUNPOU_3, SUNPOU_4 ASC")
                     Case Else
-                        findedRows = m_ds.Tables(0).Select(strWhereResult, "HIN_CD ASC")
+                        foundRows = m_ds.Tables(0).Select(strWhereResult, "HIN_CD ASC")
                 End Select
 
-                For i As Integer = 0 To findedRows.Length - 1
-                    resultTable.ImportRow(findedRows(i))
+                For i As Integer = 0 To foundRows.Length - 1
+                    resultTable.ImportRow(foundRows(i))
                 Next
 
                 ' Removing first makes resultTable index 0 once added, so code reading Tables(0)
