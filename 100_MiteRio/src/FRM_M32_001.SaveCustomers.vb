@@ -462,7 +462,7 @@ Partial Public Class FRM_M32_001
 
         Dim blnTran As Boolean   'トランザクション開始フラグ
 
-        Dim fctmp As Integer '0=OK, 0<NG
+        Dim intRtn As Integer '0=OK, 0<NG
         Dim i As Integer
         Dim gtypWriteData As CLS_M32_Toksk.gtypToksk
 
@@ -502,8 +502,8 @@ Partial Public Class FRM_M32_001
                     Case MstDef.defKousin.Del '削除
                         ' Rows are written in list order. The first nonzero result stops the loop,
                         ' and the rollback in Finally undoes the rows already written.
-                        fctmp = m_clsToksk.FncDelete(gtypWriteData.CD, False, PO_ErrMsg)
-                        If fctmp <> 0 Then
+                        intRtn = m_clsToksk.FncDelete(gtypWriteData.CD, False, PO_ErrMsg)
+                        If intRtn <> 0 Then
                             'キャンセル
                             Exit Function
                         End If
@@ -511,8 +511,8 @@ Partial Public Class FRM_M32_001
                     Case MstDef.defKousin.Add '追加
 
                         '共通部
-                        fctmp = m_clsToksk.FncInsert(gtypWriteData, False, PO_ErrMsg)
-                        If fctmp <> 0 Then
+                        intRtn = m_clsToksk.FncInsert(gtypWriteData, False, PO_ErrMsg)
+                        If intRtn <> 0 Then
                             'キャンセル
                             Exit Function
                         End If
@@ -520,8 +520,8 @@ Partial Public Class FRM_M32_001
                     Case MstDef.defKousin.Upd '更新
 
                         '共通部
-                        fctmp = m_clsToksk.FncUpdate(gtypWriteData, False, PO_ErrMsg)
-                        If fctmp <> 0 Then
+                        intRtn = m_clsToksk.FncUpdate(gtypWriteData, False, PO_ErrMsg)
+                        If intRtn <> 0 Then
                             'キャンセル
                             Exit Function
                         End If
