@@ -529,7 +529,7 @@ Partial Public Class FRM_M32_001
                     End If
 
                     'コントロールの初期化
-                    KobetuInitContorl()
+                    KobetuInitControl()
 
                     Me.ActiveControl = txtCd
 

@@ -293,7 +293,7 @@ Ret_L1:
             PI_Cd = Trim(PI_Cd)
             m_curTaisyo = enmTaisyo.Kobetu
 
-            Call Me.KobetuInitContorl()
+            Call Me.KobetuInitControl()
 
             ' The IME reading of the name typed into txtNm1 is written to txtKm.
             Call ImeComp.SetReadingStringOutput(Me.txtNm1, New GrapeCity.Win.Editors.ReadingStringOutput(Me.txtKm))

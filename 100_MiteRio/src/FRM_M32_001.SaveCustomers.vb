@@ -581,7 +581,7 @@ Partial Public Class FRM_M32_001
 
 #Region "別画面の設定"
 
-    Private Sub KobetuInitContorl()
+    Private Sub KobetuInitControl()
 
         Dim strErrMsg As String = ""
         Dim gtypWriteData As New CLS_M32_Toksk.gtypToksk
