@@ -353,7 +353,7 @@ Partial Public Class FRM_M42_001
                         End If
                     End If
 
-                    KobetuInitContorl()
+                    KobetuInitControl()
 
                     'カーソル
                     Me.ActiveControl = Me.txtCd

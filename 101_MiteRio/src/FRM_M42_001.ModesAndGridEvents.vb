@@ -328,7 +328,7 @@ Partial Public Class FRM_M42_001
 
             m_curTaisyo = enmTaisyo.Kobetu
 
-            KobetuInitContorl()
+            KobetuInitControl()
 
             '漢字設定
             ImeComp.SetReadingStringOutput(txtNm1, New GrapeCity.Win.Editors.ReadingStringOutput(txtKm, CType(0, GrapeCity.Win.Editors.ReadingStringOutputMode)))

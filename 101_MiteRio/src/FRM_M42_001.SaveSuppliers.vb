@@ -262,7 +262,7 @@ Partial Public Class FRM_M42_001
                     wkSirsk.FB_FURI_HOU_FL = MDL_M42_Main.m_listFbFuriHouFl.Item(cboFbFuriHouFl.SelectedIndex).value
                     wkSirsk.INPMAN = FK01.gstrInpMan
                     ' lblCnter shows the counter with a "回" suffix. For example, "3回" becomes 3.
-                    ' KobetuInitContorl sets it to "0回" for a new record.
+                    ' KobetuInitControl sets it to "0回" for a new record.
                     wkSirsk.CNTER = CInt(Replace(lblCnter.Text, "回", ""))
 
                     Select Case wkSirsk.KousinSiji
@@ -389,7 +389,7 @@ Partial Public Class FRM_M42_001
     ''' Resets the detail form to the defaults for a new supplier. KousinSirsk treats the "新規" mode
     ''' text as an Add.
     ''' </summary>
-    Private Sub KobetuInitContorl()
+    Private Sub KobetuInitControl()
         Dim wkSirsk As CLS_M42_Sirsk.gtypSirsk
         wkSirsk = New CLS_M42_Sirsk.gtypSirsk
 
