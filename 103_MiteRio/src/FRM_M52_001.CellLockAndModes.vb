@@ -412,7 +412,7 @@ Partial Public Class FRM_M52_001
 
             m_curTaisyo = enmTaisyo.Kobetu
 
-            KobetuInitContorl()
+            KobetuInitControl()
             ' Set on every switch to this view: the IME reading of txtNm1 is written into txtKm
             ' each time.
             ImeComp.SetReadingStringOutput(Me.txtNm1, New GrapeCity.Win.Editors.ReadingStringOutput(txtKm,

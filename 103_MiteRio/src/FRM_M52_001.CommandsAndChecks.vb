@@ -68,7 +68,7 @@ Partial Public Class FRM_M52_001
                         End If
                     End If
 
-                    KobetuInitContorl()
+                    KobetuInitControl()
                     ActiveControl = txtCd
                     SubChangeMode(MyMode.KobetuInit, False)
 

@@ -274,7 +274,7 @@ Partial Public Class FRM_M52_001
     End Sub
 
     ''' <summary>個別を新規入力の状態にする</summary>
-    Private Sub KobetuInitContorl()
+    Private Sub KobetuInitControl()
         lblMode.Text = "新規"
         lblMode.BackColor = FK01.gcolorModeNew
 
