@@ -444,48 +444,48 @@ Partial Public Class FRM_M32_001
 
                     '回収種別が「口振」の回収方法コードを使用する場合、回収方法テーブルの内容チェック
                     For cnt = 0 To 5
-                        Dim TragetTxt As Control = Nothing
+                        Dim TargetTxt As Control = Nothing
 
                         Select Case cnt
                             Case 0
                                 If CInt(cboSimeYmd1.Text) = 0 Then
                                     Continue For
                                 End If
-                                TragetTxt = txtKaisyuCd1
+                                TargetTxt = txtKaisyuCd1
                             Case 1
                                 If CInt(cboSimeYmd2.Text) = 0 Then
                                     Continue For
                                 End If
-                                TragetTxt = txtKaisyuCd2
+                                TargetTxt = txtKaisyuCd2
                             Case 2
                                 If CInt(cboSimeYmd3.Text) = 0 Then
                                     Continue For
                                 End If
-                                TragetTxt = txtKaisyuCd3
+                                TargetTxt = txtKaisyuCd3
                             Case 3
                                 If cboChuketM.Text.Trim = "" Then
                                     Continue For
                                 End If
-                                TragetTxt = txtChuketKaisyuCd
+                                TargetTxt = txtChuketKaisyuCd
                             Case 4
                                 If cboHonketM.Text.Trim = "" Then
                                     Continue For
                                 End If
-                                TragetTxt = txtHonketKaisyuCd
+                                TargetTxt = txtHonketKaisyuCd
                             Case 5
                                 If radSimeTudo.Checked = False Then
                                     Continue For
                                 End If
-                                TragetTxt = txtKaisyuCdTudo
+                                TargetTxt = txtKaisyuCdTudo
                         End Select
 
                         Dim KaisyuList As New List(Of CLS_M23_Kaisyu.gtypKaisyu)
                         ' Any nonzero result counts as failure, and the generic message replaces
                         ' whatever the lookup put in strMsg.
-                        Ret = m_clsKaisyu.GetKaisyu(KaisyuList, strMsg, TragetTxt.Text.Trim, 0D)
+                        Ret = m_clsKaisyu.GetKaisyu(KaisyuList, strMsg, TargetTxt.Text.Trim, 0D)
                         If Ret <> 0 Then
                             strMsg = "回収方法マスタのチェックに失敗しました"
-                            Me.ActiveControl = TragetTxt
+                            Me.ActiveControl = TargetTxt
                             Exit Try
                         End If
 
@@ -493,13 +493,13 @@ Partial Public Class FRM_M32_001
                         ' That line's first collection type must be Koufuri.
                         If KaisyuList.Count > 1 Then
                             strMsg = "振替依頼する得意先の場合、回収方法コードには回収方法が１行のみのコードを指定してください"
-                            Me.ActiveControl = TragetTxt
+                            Me.ActiveControl = TargetTxt
                             Exit Try
                         End If
 
                         If KaisyuList(0).KAISYU_SYU_FL_1 <> FKDef.genmKaisyuSyuFl.Koufuri Then
                             strMsg = "振替依頼する得意先の場合、回収種別が「口振」の回収方法コードを指定してください"
-                            Me.ActiveControl = TragetTxt
+                            Me.ActiveControl = TargetTxt
                             Exit Try
 
                         End If
