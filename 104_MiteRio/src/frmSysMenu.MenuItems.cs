@@ -1020,11 +1020,11 @@ namespace MiteRio
 					return;
 				}
 
-				var objFrmKaimenKaishe = new frmKaisyaSet();
+				var objFrmKaisyaSet = new frmKaisyaSet();
 
-				objFrmKaimenKaishe.ShowDialog();
+				objFrmKaisyaSet.ShowDialog();
 
-				objFrmKaimenKaishe.Dispose();
+				objFrmKaisyaSet.Dispose();
 
 				// After the dialog closes the caption, operation info, buttons, menus and status
 				// bar are rebuilt, because the selected company may have changed; each step
