@@ -19,7 +19,7 @@ Public Class Com01
     ''' <summary>エラーログの出力フォルダ</summary>
     Public m_logDir As String = ""
     ''' <summary>一度でも接続に成功したか</summary>
-    Public m_OpenSuccessed As Boolean = False
+    Public m_OpenSucceeded As Boolean = False
     ''' <summary>接続先サーバの種別</summary>
     Public m_DBServerFl As Com01Def.genmDBServerFl = Com01Def.genmDBServerFl.Lan
 
@@ -111,7 +111,7 @@ Public Class Com01
         End If
         If m_cnn.State <> ConnectionState.Open Then
             m_cnn.Open()
-            m_OpenSuccessed = True
+            m_OpenSucceeded = True
         End If
     End Sub
 

@@ -392,7 +392,7 @@ Partial Public Module FK01
         '
         '-共通クラスをクローズ、廃棄
         If gcnnMain IsNot Nothing Then
-            If gcnnMain.m_OpenSuccessed Then FK01.FK01_FncClear_PGID(gstrPgID, strRetMsg)
+            If gcnnMain.m_OpenSucceeded Then FK01.FK01_FncClear_PGID(gstrPgID, strRetMsg)
             Try
                 gcnnMain.Close()
             Catch ex As Exception

@@ -44,7 +44,7 @@ Public Class Com01Tests
         Assert.NotEqual("", ds.Tables("M02").Rows(0)("KAISYA_NM").ToString.Trim)
         Dim ds2 As DataSet = Nothing
         Assert.Equal(Com01Def.Com01Err.Inv, m_cnn.ExecuteAdapter("SELECT KAISYA_NM FROM M02_KAISYA WHERE KAISYA_CD = 'ZZZZ'", ds2, ""))
-        Assert.True(m_cnn.m_OpenSuccessed)
+        Assert.True(m_cnn.m_OpenSucceeded)
     End Sub
 
     <Fact>
