@@ -23,7 +23,7 @@ Public Class FRM_M50_004
     ' 戻り値：なし
     '
     '==================================================================================================
-    Private Sub FRM_50_004_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FRM_M50_004_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Dim strErrMsg As String = ""
         Dim strPath As String = ""
@@ -96,7 +96,7 @@ Public Class FRM_M50_004
     ' 戻り値：なし
     '
     '==================================================================================================
-    Private Sub FRM_50_004_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub FRM_M50_004_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
         '入力内容をiniファイルに保存
         Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "FilePath", txtFilePath.Text)
@@ -132,7 +132,7 @@ Public Class FRM_M50_004
     ' 戻り値：なし
     '
     '==================================================================================================
-    Private Sub FRM_50_004_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub FRM_M50_004_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
 
         Select Case e.KeyCode
             Case Keys.Escape
