@@ -19,7 +19,7 @@ Public Class FRM_M52_002
     ' Excel帳票のテンプレートファイル名
     Public m_ExcelTemplateNm As String
     '▲------- メンバー変数 -------▲
-    Private Sub FRM_M52_003_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FRM_M52_002_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim strMsg As String = ""
         Dim strWk As String = ""
 
@@ -101,7 +101,7 @@ Public Class FRM_M52_002
     End Sub
 
     'フォームキー押下時処理
-    Private Sub FRM_M52_003_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
+    Private Sub FRM_M52_002_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         ' KeyPreview is set in the designer, so Esc reaches the form even while an input box has
         ' focus.
         Select Case e.KeyCode
