@@ -132,7 +132,7 @@ Public Class FRM_M52_005
     ''' <summary>
     ''' フォームLoad
     ''' </summary>
-    Private Sub FRM_M42_005_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub FRM_M52_005_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Dim ds As DataSet = Nothing
         Dim strMessage As String = ""
         Dim ctl As Control = Nothing
@@ -392,7 +392,7 @@ Public Class FRM_M52_005
 
     End Sub
 
-    Private Sub FRM_M42_005_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub FRM_M52_005_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
 
         Dim ret As Boolean
 
