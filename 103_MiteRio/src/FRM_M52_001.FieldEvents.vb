@@ -671,7 +671,7 @@ Partial Public Class FRM_M52_001
 
     End Sub
     '追加(UPDATEビルド機能（1）)
-    Private Sub bgWorker_RunWorkerCompleted(ByVal sender As Object, _
+    Private Sub bgWorkerKousin_RunWorkerCompleted(ByVal sender As Object, _
                                             ByVal e As RunWorkerCompletedEventArgs) Handles bgWorkerKousin.RunWorkerCompleted
         Dim strMsg As String = ""
 
