@@ -414,7 +414,7 @@ Partial Public Class FRM_M21_001
     ''' <summary>
     ''' キー押下処理
     ''' </summary>
-    Private Sub txtInputDummy_KeyDown(sender As Object, e As KeyEventArgs) _
+    Private Sub ItiranEditor_KeyDown(sender As Object, e As KeyEventArgs) _
         Handles txtItiranNm.KeyDown, txtItiranCd.KeyDown, cboItiranCombo.KeyDown, txtItiranNm2.KeyDown, txtItiranHijyu.KeyDown, txtItiranMetuke.KeyDown
         FncItiranKeyDown(sender, e)
     End Sub
