@@ -264,7 +264,7 @@ Partial Public Class CLS_D06_Jyu 'clsJyutyu.vb
             ' with -255.
             Select Case (RtnStatus)
                 Case -150, -100
-                    Return CInt(RtnStatus)
+                    Return RtnStatus
                 Case 0
                     'NOP
                 Case Else
