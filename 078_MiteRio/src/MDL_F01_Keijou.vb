@@ -508,7 +508,7 @@ Exit_Function:
 
 				End Select
 
-				li.Tag = CInt(index)
+				li.Tag = index
 
 				PO_ListView.Items.Add(li)
 			Next
