@@ -170,7 +170,7 @@ Public Class FRM_F01_001
     ''' <param name="sender">呼び出し元オブジェクト</param>
     ''' <param name="e">イベントパラメータ</param>
     ''' <remarks></remarks>
-    Private Sub FRM_M32_001_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub FRM_F01_001_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         '操作ログ書き込み
         Call FK01_WriteOpeLog("終了", "")
 
