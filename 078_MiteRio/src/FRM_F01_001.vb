@@ -193,7 +193,7 @@ Public Class FRM_F01_001
     ''' <param name="sender">発生元オブジェクト</param>
     ''' <param name="e">イベント引数</param>
     ''' <remarks></remarks>
-    Private Sub FRM_LU42_001_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub FRM_F01_001_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         ' Enter is left to the control while its dropdown is open.
         If GetCustomControlIsDroppedDown(Me.ActiveControl) = True Then Exit Sub
 
