@@ -260,7 +260,7 @@ Public Class MonthlyClosingForm
     End Sub
 
 
-    Private Sub FRM_M21_001_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub FRM_F10_001_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         Dim ERR_MSG As String = ""
         Dim sTmp As String = ""
