@@ -217,7 +217,7 @@ Public Class MonthlyClosingForm
     End Function
 
 
-    Private Sub txtYM_Validating(sender As Object, e As EventArgs) Handles txtYM.ModifiedChanged
+    Private Sub txtYM_ModifiedChanged(sender As Object, e As EventArgs) Handles txtYM.ModifiedChanged
         Dim ERR_MSG As String
         ERR_MSG = ""
         Try
