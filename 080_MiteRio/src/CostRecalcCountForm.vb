@@ -29,7 +29,7 @@ Public Class CostRecalcCountForm
     ''' The button has DialogResult Cancel, so a normal close returns Cancel; only a failure changes
     ''' it to Abort.
     ''' </summary>
-    Private Sub btnOk_Click(sender As Object, e As EventArgs) Handles btnClose.Click
+    Private Sub btnClose_Click(sender As Object, e As EventArgs) Handles btnClose.Click
 
         Dim strMsg As String = ""
 
