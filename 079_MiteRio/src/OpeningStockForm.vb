@@ -1095,7 +1095,7 @@ Public Class OpeningStockForm
 #End Region
 
 #Region "一覧内キー操作イベント処理"
-    Private Sub txtJigyouCd_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs _
+    Private Sub ItiranEditor_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs _
                 ) Handles txtItiranCd.KeyDown, txtItiranNum.KeyDown, txtItiranNum.KeyDownArrow, txtItiranDate.KeyDown
 
         '一覧keydown処理
