@@ -1851,7 +1851,7 @@ Public Class FRM_DL21_001
 
 #Region "自動セット"
 
-    Private Sub txtDenYmdFr_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtChgYmdFr.Validated
+    Private Sub txtChgYmdFr_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtChgYmdFr.Validated
         Dim txtFrom As Ctl_GcColorDate = txtChgYmdFr
         Dim txtTo As Ctl_GcColorDate = txtChgYmdTo
 
