@@ -2144,7 +2144,7 @@ ExitPoint:
         End If
     End Sub
 
-    Private Sub txtDenYmdFr_Validated(sender As Object, e As EventArgs) Handles txtNoukiYmdFr.Validated, txtChgYmdFr.Validated
+    Private Sub txtYmdFr_Validated(sender As Object, e As EventArgs) Handles txtNoukiYmdFr.Validated, txtChgYmdFr.Validated
         Dim txtTarget1 As Ctl_GcColorDate
         Dim txtTarget2 As Ctl_GcColorDate
 
