@@ -13,7 +13,7 @@ Partial Public Class FRM_D61_001
 
 #Region " コントロールイベント "
 
-    Private Sub chkSokuden_Nouhin_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) _
+    Private Sub chkSokuden_PrdSiji_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) _
         Handles chkSokuden_PrdSiji.CheckedChanged
 
         ' Only checking the box enables the update button. Unchecking it leaves the button as it
