@@ -417,7 +417,7 @@ Partial Public Class ProcessingInputForm
 #End Region
 
 #Region "即伝指示書のチェック変更"
-    Private Sub chkSokuden_Chumon_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkSokudenSijisyo.CheckedChanged
+    Private Sub chkSokudenSijisyo_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkSokudenSijisyo.CheckedChanged
         ' Checking the box enables the update button, but unchecking it does not disable the
         ' button again.
         If (Me.chkSokudenSijisyo.Checked = True) Then
