@@ -121,7 +121,7 @@ Partial Public Class ProcessingInputForm
         End If
     End Sub
 
-    Private Sub spd1_ButtonClicked(ByVal sender As Object, ByVal e As FarPoint.Win.Spread.EditorNotifyEventArgs) Handles DetailSpread.ButtonClicked
+    Private Sub DetailSpread_ButtonClicked(ByVal sender As Object, ByVal e As FarPoint.Win.Spread.EditorNotifyEventArgs) Handles DetailSpread.ButtonClicked
         Dim idxGrid As Integer
         Dim idxField As Integer
         ' Only buttons in grid 0 are acted on. A click there toggles the delete check for that
@@ -135,7 +135,7 @@ Partial Public Class ProcessingInputForm
         End If
     End Sub
 
-    Private Sub spd1_CellClick(ByVal sender As Object, ByVal e As FarPoint.Win.Spread.CellClickEventArgs) Handles DetailSpread.CellClick
+    Private Sub DetailSpread_CellClick(ByVal sender As Object, ByVal e As FarPoint.Win.Spread.CellClickEventArgs) Handles DetailSpread.CellClick
         Dim ErMsg As String = ""
 
         Try
@@ -158,10 +158,10 @@ Partial Public Class ProcessingInputForm
         End Try
     End Sub
 
-    Private Sub spd1_EnabledChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DetailSpread.EnabledChanged
+    Private Sub DetailSpread_EnabledChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DetailSpread.EnabledChanged
     End Sub
 
-    Private Sub spd1_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles DetailSpread.Enter
+    Private Sub DetailSpread_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles DetailSpread.Enter
         '修正⇒Tabで入るとFill色になってしまう
 
         If m_SpdMouseDownFlg = True Then
@@ -173,17 +173,17 @@ Partial Public Class ProcessingInputForm
         m_SpdMouseDownFlg = False
     End Sub
 
-    Private Sub spd1_EnterCell(ByVal sender As Object, ByVal e As FarPoint.Win.Spread.EnterCellEventArgs) Handles DetailSpread.EnterCell
+    Private Sub DetailSpread_EnterCell(ByVal sender As Object, ByVal e As FarPoint.Win.Spread.EnterCellEventArgs) Handles DetailSpread.EnterCell
         m_SpdMouseDownFlg = False
 
         Call ShowEditor(e.Row, e.Column, True, False)
     End Sub
 
-    Private Sub spd1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DetailSpread.KeyDown
+    Private Sub DetailSpread_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DetailSpread.KeyDown
         FncItiranKeyDown(sender, e)
     End Sub
 
-    Private Sub spd1_LeaveCell(ByVal sender As Object, ByVal e As FarPoint.Win.Spread.LeaveCellEventArgs) Handles DetailSpread.LeaveCell
+    Private Sub DetailSpread_LeaveCell(ByVal sender As Object, ByVal e As FarPoint.Win.Spread.LeaveCellEventArgs) Handles DetailSpread.LeaveCell
         '入力項目から他へ移動する時、入力内容を反映させる
         m_SpdMouseDownFlg = False
 
@@ -191,7 +191,7 @@ Partial Public Class ProcessingInputForm
         Call HideEditor(True)
     End Sub
 
-    Private Sub spd1_LeftChange(ByVal sender As Object, ByVal e As FarPoint.Win.Spread.LeftChangeEventArgs) Handles DetailSpread.LeftChange
+    Private Sub DetailSpread_LeftChange(ByVal sender As Object, ByVal e As FarPoint.Win.Spread.LeftChangeEventArgs) Handles DetailSpread.LeftChange
         If m_curEditor IsNot Nothing Then
             ' Frozen columns do not move on horizontal scroll. The editor is repositioned only
             ' when its cell is in the scrolling part.
@@ -201,11 +201,11 @@ Partial Public Class ProcessingInputForm
         End If
     End Sub
 
-    Private Sub spd1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DetailSpread.MouseDown
+    Private Sub DetailSpread_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DetailSpread.MouseDown
         m_SpdMouseDownFlg = True
     End Sub
 
-    Private Sub spd1_TopChange(ByVal sender As Object, ByVal e As FarPoint.Win.Spread.TopChangeEventArgs) Handles DetailSpread.TopChange
+    Private Sub DetailSpread_TopChange(ByVal sender As Object, ByVal e As FarPoint.Win.Spread.TopChangeEventArgs) Handles DetailSpread.TopChange
         If m_curEditor IsNot Nothing Then
             ' Same rule for frozen rows on vertical scroll.
             If m_curRow >= spd1_Main.FrozenRowCount Then
