@@ -444,10 +444,8 @@ Partial Public Class FRM_D61_001
                         Case 3  '品目
                             e.Handled = True
 
-                            Dim LastFKCode As String = strCdBfr   '###638 保持
-
                             ' The search list is positioned at the code held before the key press.
-                            gusrFK02_HinCdTop = LastFKCode
+                            gusrFK02_HinCdTop = strCdBfr
                             iRet = FK02.FK02_Search_Hin(txtEditorStr_Cd.Text, True, FK02.FK02Siyokbn.SiyoOn, "", "", "", 0, 0, 0, 1, -1, 0, 0)    '###138,640 Upd
                             If iRet = 0 Then
 
@@ -520,8 +518,7 @@ Partial Public Class FRM_D61_001
                             ' moving on.
                             If txtEditorStr_Cd.Text = "" Then
                                 e.Handled = True
-                                Dim LastFKCode As String = strCdBfr   '###638 保持
-                                gusrFK02_HinCdTop = LastFKCode
+                                gusrFK02_HinCdTop = strCdBfr
                                 iRet = FK02.FK02_Search_Hin(txtEditorStr_Cd.Text, True, FK02.FK02Siyokbn.SiyoOn, "", "", "", 0, 0, 0, 1, -1, 0, 0)   '###835 Upd
                                 If iRet = 0 Then
 
