@@ -512,8 +512,7 @@ Partial Public Class ProcessingInputForm
 
             Select Case TypeName(m_curEditor)
                 Case "Ctl_GcColorText"
-                    Dim tmp As String = GetCellValue_String(spd1_Main, m_curRow, m_curCol)
-                    CType(m_curEditor, Ctl_GcColorText).Text = tmp
+                    CType(m_curEditor, Ctl_GcColorText).Text = GetCellValue_String(spd1_Main, m_curRow, m_curCol)
                     ' Modified is cleared so that loading a value is not treated as a user
                     ' edit.
                     CType(m_curEditor, Ctl_GcColorText).Modified = False
@@ -580,8 +579,7 @@ Partial Public Class ProcessingInputForm
                             CType(m_curEditor, Ctl_GcColorCombo).SelectedIndex = iSelIdx
                             CType(m_curEditor, Ctl_GcColorCombo).Modified = False
                         Case 23      '単位
-                            Dim tmp As String = GetCellValue_String(spd1_Main, m_curRow, m_curCol)
-                            CType(m_curEditor, Ctl_GcColorCombo).Text = tmp
+                            CType(m_curEditor, Ctl_GcColorCombo).Text = GetCellValue_String(spd1_Main, m_curRow, m_curCol)
                             CType(m_curEditor, Ctl_GcColorCombo).Modified = False
                     End Select
             End Select
