@@ -176,10 +176,10 @@ Public Class FRM_F01_001
 
         '画面章の保持
         Call Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CInt(Me.WindowState))
-        Call Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CInt(Me.Width))
-        Call Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CInt(Me.Height))
-        Call Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CInt(Me.Top))
-        Call Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CInt(Me.Left))
+        Call Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", Me.Width)
+        Call Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", Me.Height)
+        Call Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", Me.Top)
+        Call Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", Me.Left)
 
         'インポート画面の設定を保持
         Call WriteSetteiFile(m_taisyoM)
