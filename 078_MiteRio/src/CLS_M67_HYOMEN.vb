@@ -879,7 +879,7 @@ Public Class CLS_M67_HYOMEN
                 ComErrCd = m_Com01.ExecuteAdapter(strSQL, ds, "")
                 ' A result of 0 means a referencing row was found, so deletion is refused. Inv
                 ' means none was found, and the loop continues.
-                If ComErrCd = 0 Then
+                If ComErrCd = Com01Def.Com01Err.OK Then
                     PO_ErrMsg = "この表面処理は" & strChkTblNM & "で使用されているため削除できません(表面処理コード[" & PI_DelCd & "])"
                     FncDeleteCheck = 15
                     Exit Try
