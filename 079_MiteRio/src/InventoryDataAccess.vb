@@ -110,7 +110,7 @@ Friend Module InventoryDataAccess
         Dim strSQL As New System.Text.StringBuilder
         Dim intCount As Integer
 
-        Dim objTrans As Com01Def.Com01Err              'トランザクション
+        Dim ComErrCd As Com01Def.Com01Err              'トランザクション
         Dim bolTrans As Boolean = False                'トランザクション中かどうか
         Dim strHinCD As String = ""
         Dim lngSUNPOU_1 As Decimal
@@ -125,8 +125,8 @@ Friend Module InventoryDataAccess
 
             ' A nonzero result means no transaction was opened, so bolTrans stays False and no
             ' rollback is attempted.
-            objTrans = gcnnMain.BeginTrans
-            If objTrans <> 0 Then
+            ComErrCd = gcnnMain.BeginTrans
+            If ComErrCd <> 0 Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Try
             End If
@@ -161,12 +161,12 @@ Friend Module InventoryDataAccess
                 strSQL.AppendLine(" KAISYA_CD = '" & gstrKaiCd & "' ")
                 ' The deleted count is not used; deleting zero rows is normal for a row that was
                 ' never saved.
-                objTrans = gcnnMain.RunSql(strSQL.ToString, intCount)
+                ComErrCd = gcnnMain.RunSql(strSQL.ToString, intCount)
 
                 ' Any negative result aborts the whole batch. Exit Try leaves -255, so rows
                 ' already written in this loop are rolled back.
-                If objTrans < 0 Then
-                    If objTrans = Com01Def.Com01Err.LockErr Then
+                If ComErrCd < 0 Then
+                    If ComErrCd = Com01Def.Com01Err.LockErr Then
                         PO_ErrMsg = "他端末または自端末で処理中のため、既存在庫登録データの削除に失敗しました。"
                         PO_ErrMsg = PO_ErrMsg & "（倉庫商品累計　倉庫コード[" & CType(drNewRow("SOUKO_CD"), String) & "]　商品コード[" & strHinCD & "]）"
                     Else
@@ -245,15 +245,15 @@ Friend Module InventoryDataAccess
                         strSQL.AppendLine(" 0 ")
                         strSQL.AppendLine(")")
 
-                        objTrans = gcnnMain.RunSql(strSQL.ToString, 0)
-                        If objTrans < 0 Then
+                        ComErrCd = gcnnMain.RunSql(strSQL.ToString, 0)
+                        If ComErrCd < 0 Then
                             ' A key clash here means another process inserted the same key between
                             ' this row's delete and insert.
-                            If objTrans = Com01Def.Com01Err.PrKeyErr Then
+                            If ComErrCd = Com01Def.Com01Err.PrKeyErr Then
                                 PO_ErrMsg = "他の端末または他の処理で同じ主キーをもつデータが登録されたため登録できませんでした。"
                                 PO_ErrMsg = PO_ErrMsg & "（倉庫商品累計　倉庫コード[" & CType(drNewRow("SOUKO_CD"), String) & "]　商品コード[" & strHinCD & "]）"
                                 Exit Try
-                            ElseIf objTrans = Com01Def.Com01Err.LockErr Then
+                            ElseIf ComErrCd = Com01Def.Com01Err.LockErr Then
                                 PO_ErrMsg = "他の端末または他の処理で処理中のため、追加処理ができませんでした。"
                                 PO_ErrMsg = PO_ErrMsg & "（倉庫商品累計　倉庫コード[" & CType(drNewRow("SOUKO_CD"), String) & "]　商品コード[" & strHinCD & "]）"
                                 Exit Try
