@@ -112,13 +112,13 @@ Partial Public Class FRM_D61_001
     '===================================================================================================
     '   処理概要 : 接頭フォーカス喪失イベント
     ' 
-    '        名称 : txtSunpu_Validating
+    '        名称 : txtSunpou_Validating
     '   @Param   : sender - 発生オブジェクト情報
     '   @param   : e      - イベントオブジェクト
     '   @Return  : なし  
     '
     '===================================================================================================
-    Private Sub txtSunpu_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) _
+    Private Sub txtSunpou_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) _
         Handles txtSunpou_1.Validating, txtSunpou_2.Validating, _
                 txtSunpou_3.Validating, txtSunpou_4.Validating
 
