@@ -76,7 +76,7 @@ Partial Public Class ProcessingInputForm
         Dim SuryoPrcsKg As Decimal = 0
         Dim PCShrKbnSlctd As String = ""
         Dim TankaPrcs As Decimal = 0
-        Dim tmpDec As Decimal
+        Dim KinPrcs As Decimal
         Dim TkmSbt As FKDef.genmKngHsuFl
         Try
             With m_SpdInfo
@@ -135,10 +135,10 @@ Partial Public Class ProcessingInputForm
                 End If
 
                 '加工人件費変更
-                AutoCalc_Kin(PCShrKbnSlctd, SuryoPrcs, SuryoPrcsKg, TankaPrcs, TkmSbt, tmpDec)
+                AutoCalc_Kin(PCShrKbnSlctd, SuryoPrcs, SuryoPrcsKg, TankaPrcs, TkmSbt, KinPrcs)
                 ' AutoCalc_Kin gets the values after the sign change, so the amount follows the
-                ' new sign. Its result comes back in tmpDec and is stored in Fld(25).
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(25).Dan, .Fld(25).Retu, tmpDec)
+                ' new sign. Its result comes back in KinPrcs and is stored in Fld(25).
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(25).Dan, .Fld(25).Retu, KinPrcs)
 
                 ' 仮原価計算
                 SpdInput_On_Genka(PI_FirstRow, False)
