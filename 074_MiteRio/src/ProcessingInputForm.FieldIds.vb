@@ -19,33 +19,33 @@ Partial Public Class ProcessingInputForm
     ''' <summary>ProcessingInputForm.SpreadEvents.vb の明細項目名 → 同じ列の FieldId</summary>
     Private Enum e_SpdFldNo
         '数値エディタで何もしない項目
-        TeikeiSuu = FieldId.SUNPOU_1
-        SyohizaikoNo = FieldId.SUNPOU_2
-        SyukaHi = FieldId.SUNPOU_4
-        SyukaHiP1 = FieldId.TANI_JUR
-        SyukaHiP2 = FieldId.KOUSA_1_P
-        Tanka = FieldId.GENTANKA
-        KakouSaki = FieldId.KOUSA_1_N
-        Kingaku = FieldId.GENKA
+        SUNPOU_1 = FieldId.SUNPOU_1
+        SUNPOU_2 = FieldId.SUNPOU_2
+        SUNPOU_4 = FieldId.SUNPOU_4
+        TANI_JUR = FieldId.TANI_JUR
+        KOUSA_1_P = FieldId.KOUSA_1_P
+        GENTANKA = FieldId.GENTANKA
+        KOUSA_1_N = FieldId.KOUSA_1_N
+        GENKA = FieldId.GENKA
         '符号付き項目(削除・＋キーで強制符号を外す)
-        Suuryo = FieldId.INSU
-        AtuSei = FieldId.JUR
-        HanniZai = FieldId.KOUSA_2_P
-        Waku = FieldId.KOUSA_2_N
+        INSU = FieldId.INSU
+        JUR = FieldId.JUR
+        KOUSA_2_P = FieldId.KOUSA_2_P
+        KOUSA_2_N = FieldId.KOUSA_2_N
         '伝区・先頭入力項目
-        Denku = FieldId.DENKU_CD
-        SeikeiHoho = FieldId.DENKU_RM
+        DENKU_CD = FieldId.DENKU_CD
+        DENKU_RM = FieldId.DENKU_RM
         '行挿入時に上の行から引き継ぐ G№
-        KakouBuSuu = FieldId.GNO
+        GNO = FieldId.GNO
         '行複写時に元の行から引き継がない項目(明細連番・受注紐付け・ロット使用数)
-        TeikeiKbn = FieldId.MEI_SEQ
-        KakouNo = FieldId.JYU_NO
-        KakouEdaNo = FieldId.JLINE_NO
-        MoldNS1 = FieldId.JDATA_NO
-        MoldNS2 = FieldId.JMEI_SEQ
-        MoldHS1 = FieldId.LotCutCnt
-        MoldHS2 = FieldId.LotUriCnt
-        MoldSuu = FieldId.LotPrdCnt
+        MEI_SEQ = FieldId.MEI_SEQ
+        JYU_NO = FieldId.JYU_NO
+        JLINE_NO = FieldId.JLINE_NO
+        JDATA_NO = FieldId.JDATA_NO
+        JMEI_SEQ = FieldId.JMEI_SEQ
+        LotCutCnt = FieldId.LotCutCnt
+        LotUriCnt = FieldId.LotUriCnt
+        LotPrdCnt = FieldId.LotPrdCnt
     End Enum
 
     ''' <summary>

@@ -33,18 +33,18 @@ Partial Public Class ProcessingInputForm
                         ' nothing.
                         If .SelectedText = .Text Then
                             Select Case CType(txtEditorNum.Tag, Integer)
-                                Case e_SpdFldNo.TeikeiSuu _
-                                   , e_SpdFldNo.SyohizaikoNo _
-                                   , e_SpdFldNo.SyukaHi _
-                                   , e_SpdFldNo.SyukaHiP1 _
-                                   , e_SpdFldNo.SyukaHiP2 _
-                                   , e_SpdFldNo.Tanka _
-                                   , e_SpdFldNo.KakouSaki _
-                                   , e_SpdFldNo.Kingaku
-                                Case e_SpdFldNo.Suuryo _
-                                   , e_SpdFldNo.AtuSei _
-                                   , e_SpdFldNo.HanniZai _
-                                   , e_SpdFldNo.Waku
+                                Case e_SpdFldNo.SUNPOU_1 _
+                                   , e_SpdFldNo.SUNPOU_2 _
+                                   , e_SpdFldNo.SUNPOU_4 _
+                                   , e_SpdFldNo.TANI_JUR _
+                                   , e_SpdFldNo.KOUSA_1_P _
+                                   , e_SpdFldNo.GENTANKA _
+                                   , e_SpdFldNo.KOUSA_1_N _
+                                   , e_SpdFldNo.GENKA
+                                Case e_SpdFldNo.INSU _
+                                   , e_SpdFldNo.JUR _
+                                   , e_SpdFldNo.KOUSA_2_P _
+                                   , e_SpdFldNo.KOUSA_2_N
                                     If .ValueSign <> ValueSignControl.None Then
                                         .ValueSign = ValueSignControl.None
                                     End If
@@ -55,18 +55,18 @@ Partial Public Class ProcessingInputForm
                 Case Keys.Add, Keys.Oemplus
                     With txtEditorNum
                         Select Case CType(txtEditorNum.Tag, Integer)
-                            Case e_SpdFldNo.TeikeiSuu _
-                               , e_SpdFldNo.SyohizaikoNo _
-                               , e_SpdFldNo.SyukaHi _
-                               , e_SpdFldNo.SyukaHiP1 _
-                               , e_SpdFldNo.SyukaHiP2 _
-                               , e_SpdFldNo.Tanka _
-                               , e_SpdFldNo.KakouSaki _
-                               , e_SpdFldNo.Kingaku
-                            Case e_SpdFldNo.Suuryo _
-                               , e_SpdFldNo.AtuSei _
-                               , e_SpdFldNo.HanniZai _
-                               , e_SpdFldNo.Waku
+                            Case e_SpdFldNo.SUNPOU_1 _
+                               , e_SpdFldNo.SUNPOU_2 _
+                               , e_SpdFldNo.SUNPOU_4 _
+                               , e_SpdFldNo.TANI_JUR _
+                               , e_SpdFldNo.KOUSA_1_P _
+                               , e_SpdFldNo.GENTANKA _
+                               , e_SpdFldNo.KOUSA_1_N _
+                               , e_SpdFldNo.GENKA
+                            Case e_SpdFldNo.INSU _
+                               , e_SpdFldNo.JUR _
+                               , e_SpdFldNo.KOUSA_2_P _
+                               , e_SpdFldNo.KOUSA_2_N
                                 ' Pressing plus on the signed fields also removes a forced sign,
                                 ' so the value is entered without one.
                                 If .ValueSign <> ValueSignControl.None Then
@@ -77,18 +77,18 @@ Partial Public Class ProcessingInputForm
                     End With
                 Case Keys.F4, Keys.Space
                     Select Case CType(txtEditorNum.Tag, Integer)
-                        Case e_SpdFldNo.HanniZai
-                            ' F4 or Space on HanniZai is consumed here and never reaches
+                        Case e_SpdFldNo.KOUSA_2_P
+                            ' F4 or Space on KOUSA_2_P is consumed here and never reaches
                             ' FncItiranKeyDown.
                             e.Handled = True
                             With m_SpdInfo
                                 '・電極入力
-                                strBuff1 = SpdComm.GetCellValue_String(spd1_Main, intDan + .Fld(e_SpdFldNo.Denku).Dan, .Fld(e_SpdFldNo.Denku).Retu)
+                                strBuff1 = SpdComm.GetCellValue_String(spd1_Main, intDan + .Fld(e_SpdFldNo.DENKU_CD).Dan, .Fld(e_SpdFldNo.DENKU_CD).Retu)
                                 Call FK07.FK07_GetDenkuIdx(m_DenkuMac, strBuff1)
                                 '・成形
-                                strBuff1 = SpdComm.GetCellValue_String(spd1_Main, intDan + .Fld(e_SpdFldNo.SeikeiHoho).Dan, .Fld(e_SpdFldNo.SeikeiHoho).Retu)
+                                strBuff1 = SpdComm.GetCellValue_String(spd1_Main, intDan + .Fld(e_SpdFldNo.DENKU_RM).Dan, .Fld(e_SpdFldNo.DENKU_RM).Retu)
                                 '・加工先
-                                strBuff2 = SpdComm.GetCellValue_String(spd1_Main, intDan + .Fld(e_SpdFldNo.KakouSaki).Dan, .Fld(e_SpdFldNo.KakouSaki).Retu)
+                                strBuff2 = SpdComm.GetCellValue_String(spd1_Main, intDan + .Fld(e_SpdFldNo.KOUSA_1_N).Dan, .Fld(e_SpdFldNo.KOUSA_1_N).Retu)
                             End With
                     End Select
             End Select
@@ -248,24 +248,24 @@ Partial Public Class ProcessingInputForm
             'スプレッドに非表示項目を追加
             With m_SpdInfo
                 ' Hidden fields copied from the source are reset here, so the new line does not
-                ' keep the source's KakouNo, KakouEdaNo, TeikeiKbn or mold counts.
-                Call SpdComm.SetCellValue_Integer(spd1_Main, intDan + .Fld(e_SpdFldNo.TeikeiKbn).Dan, _
-                                                                 .Fld(e_SpdFldNo.TeikeiKbn).Retu, 0, False)
-                Call SpdComm.SetCellValue_String(spd1_Main, intDan + .Fld(e_SpdFldNo.KakouNo).Dan, _
-                                                             .Fld(e_SpdFldNo.KakouNo).Retu, "", False)
-                Call SpdComm.SetCellValue_String(spd1_Main, intDan + .Fld(e_SpdFldNo.KakouEdaNo).Dan, _
-                                                            .Fld(e_SpdFldNo.KakouEdaNo).Retu, "", False)
+                ' keep the source's MEI_SEQ, JYU_NO, JLINE_NO, JDATA_NO, JMEI_SEQ or lot counts.
+                Call SpdComm.SetCellValue_Integer(spd1_Main, intDan + .Fld(e_SpdFldNo.MEI_SEQ).Dan, _
+                                                                 .Fld(e_SpdFldNo.MEI_SEQ).Retu, 0, False)
+                Call SpdComm.SetCellValue_String(spd1_Main, intDan + .Fld(e_SpdFldNo.JYU_NO).Dan, _
+                                                             .Fld(e_SpdFldNo.JYU_NO).Retu, "", False)
+                Call SpdComm.SetCellValue_String(spd1_Main, intDan + .Fld(e_SpdFldNo.JLINE_NO).Dan, _
+                                                            .Fld(e_SpdFldNo.JLINE_NO).Retu, "", False)
 
-                Call SpdComm.SetCellValue_Integer(spd1_Main, intDan + .Fld(e_SpdFldNo.MoldNS1).Dan, _
-                                                             .Fld(e_SpdFldNo.MoldNS1).Retu, 0, False)
-                Call SpdComm.SetCellValue_Integer(spd1_Main, intDan + .Fld(e_SpdFldNo.MoldNS2).Dan, _
-                                                             .Fld(e_SpdFldNo.MoldNS2).Retu, 0, False)
-                Call SpdComm.SetCellValue_Integer(spd1_Main, intDan + .Fld(e_SpdFldNo.MoldHS1).Dan, _
-                                                             .Fld(e_SpdFldNo.MoldHS1).Retu, 0, False)
-                Call SpdComm.SetCellValue_Integer(spd1_Main, intDan + .Fld(e_SpdFldNo.MoldHS2).Dan, _
-                                                             .Fld(e_SpdFldNo.MoldHS2).Retu, 0, False)
-                Call SpdComm.SetCellValue_Integer(spd1_Main, intDan + .Fld(e_SpdFldNo.MoldSuu).Dan, _
-                                                             .Fld(e_SpdFldNo.MoldSuu).Retu, 0, False)
+                Call SpdComm.SetCellValue_Integer(spd1_Main, intDan + .Fld(e_SpdFldNo.JDATA_NO).Dan, _
+                                                             .Fld(e_SpdFldNo.JDATA_NO).Retu, 0, False)
+                Call SpdComm.SetCellValue_Integer(spd1_Main, intDan + .Fld(e_SpdFldNo.JMEI_SEQ).Dan, _
+                                                             .Fld(e_SpdFldNo.JMEI_SEQ).Retu, 0, False)
+                Call SpdComm.SetCellValue_Integer(spd1_Main, intDan + .Fld(e_SpdFldNo.LotCutCnt).Dan, _
+                                                             .Fld(e_SpdFldNo.LotCutCnt).Retu, 0, False)
+                Call SpdComm.SetCellValue_Integer(spd1_Main, intDan + .Fld(e_SpdFldNo.LotUriCnt).Dan, _
+                                                             .Fld(e_SpdFldNo.LotUriCnt).Retu, 0, False)
+                Call SpdComm.SetCellValue_Integer(spd1_Main, intDan + .Fld(e_SpdFldNo.LotPrdCnt).Dan, _
+                                                             .Fld(e_SpdFldNo.LotPrdCnt).Retu, 0, False)
             End With
 
             With m_SpdInfo
@@ -274,7 +274,7 @@ Partial Public Class ProcessingInputForm
 
                 '先頭のEditor位置へ
                 Call HideEditor(True)
-                With m_SpdInfo.Fld(e_SpdFldNo.SeikeiHoho)
+                With m_SpdInfo.Fld(e_SpdFldNo.DENKU_RM)
                     Call ShowEditor(intDan + .Dan, .Retu, True, False)
                 End With
 
@@ -309,15 +309,15 @@ Partial Public Class ProcessingInputForm
 
 
             '前の行の加工部数を設定(1行目の場合は、1)
-            With m_SpdInfo.Fld(e_SpdFldNo.KakouBuSuu)
-                ' A new line takes KakouBuSuu from the line above; only the first line starts at
+            With m_SpdInfo.Fld(e_SpdFldNo.GNO)
+                ' A new line takes GNO from the line above; only the first line starts at
                 ' 1. For example, with DanSuu = 2 and intDan = 4, the value is read from row 2 +
                 ' Dan.
                 If intDan >= m_SpdInfo.DanSuu Then
                     Dim intWkBuSuu As Integer = SpdComm.GetCellValue_Integer(spd1_Main, intDan - m_SpdInfo.DanSuu + .Dan, .Retu)
                     Call SpdComm.SetCellValue_Integer(spd1_Main, intDan + .Dan, .Retu, intWkBuSuu, False)
                 Else
-                    ' First line: no line above to take KakouBuSuu from.
+                    ' First line: no line above to take GNO from.
                     Call SpdComm.SetCellValue_Integer(spd1_Main, intDan + .Dan, .Retu, 1, False)
                 End If
             End With
@@ -329,7 +329,7 @@ Partial Public Class ProcessingInputForm
             Call HideEditor(True)
 
             With m_SpdInfo
-                Call ShowEditor(intDan + .Fld(e_SpdFldNo.SeikeiHoho).Dan, .Fld(e_SpdFldNo.SeikeiHoho).Retu, True, False)
+                Call ShowEditor(intDan + .Fld(e_SpdFldNo.DENKU_RM).Dan, .Fld(e_SpdFldNo.DENKU_RM).Retu, True, False)
             End With
 
             Call RefreshTotal(-1)
