@@ -727,12 +727,12 @@ ExitPoint:
                 For rowBase = 0 To m_dtDenpyo.Rows.Count - 1
                     Dim drDenpyo As DataRow = m_dtDenpyo.Rows(rowBase)
 
-                    .Cells(rowBase, 0).Text = Com06.Com06_DayFmt(drDenpyo.Item("DEN_YMD").ToString())
-                    .Cells(rowBase, 1).Text = drDenpyo.Item("JYU_NO").ToString()
-                    .Cells(rowBase, 2).Text = drDenpyo.Item("TOKSK_NM1").ToString
-                    .Cells(rowBase, 3).Text = drDenpyo.Item("NOUNYU_NM1").ToString
-                    .Cells(rowBase, 4).Text = drDenpyo.Item("TAN_RM").ToString()
-                    .Cells(rowBase, 5).Text = drDenpyo.Item("INPMAN_RM").ToString()
+                    .Cells(rowBase, enmCol.DenYmd).Text = Com06.Com06_DayFmt(drDenpyo.Item("DEN_YMD").ToString())
+                    .Cells(rowBase, enmCol.JyuNo).Text = drDenpyo.Item("JYU_NO").ToString()
+                    .Cells(rowBase, enmCol.TokskNm1).Text = drDenpyo.Item("TOKSK_NM1").ToString
+                    .Cells(rowBase, enmCol.NounyuNm1).Text = drDenpyo.Item("NOUNYU_NM1").ToString
+                    .Cells(rowBase, enmCol.TanNm).Text = drDenpyo.Item("TAN_RM").ToString()
+                    .Cells(rowBase, enmCol.InpmanRm).Text = drDenpyo.Item("INPMAN_RM").ToString()
 
                     If m_frmSyori IsNot Nothing Then
                         m_frmSyori.CountUp(1)
