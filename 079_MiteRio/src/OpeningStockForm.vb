@@ -559,7 +559,7 @@ Public Class OpeningStockForm
             ' Column 6 is Sunpou3. It is hidden on every mode change when the third dimension is
             ' turned off, and no code here shows it again.
             If FK01.gunyUSE_SUNPOU_3 = 0 Then
-                spdMaster.ActiveSheet.Columns(6).Visible = False
+                spdMaster.ActiveSheet.Columns(enmCol.Sunpou3).Visible = False
             End If
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
