@@ -9,10 +9,10 @@ Public Class FRM_FK13_ZAIKO
     ''' </summary>
     Private Enum enmCol
         SoukoRm
-        Sunppou_1
-        Sunppou_2
-        Sunppou_3
-        Sunppou_4
+        Sunpou_1
+        Sunpou_2
+        Sunpou_3
+        Sunpou_4
         Jitu_Insu
         Yuko_Insu
         Jitu_Jur
@@ -207,7 +207,7 @@ Public Class FRM_FK13_ZAIKO
                 If gunyUSE_SUNPOU_3 = 0 Then
                     ' Hidden together with the header's dimension 3 input, so both follow
                     ' gunyUSE_SUNPOU_3.
-                    .Columns(enmCol.Sunppou_3).Visible = False
+                    .Columns(enmCol.Sunpou_3).Visible = False
                 End If
             End With
 
@@ -490,13 +490,13 @@ Public Class FRM_FK13_ZAIKO
                 .Soukoinfo.SOUKO_CD = CType(spdZaiko.ActiveSheet.Cells(spdZaiko_Main.ActiveRowIndex, enmCol.SoukoCd).Value, String).Trim
                 .Soukoinfo.SOUKO_RM = CType(spdZaiko.ActiveSheet.Cells(spdZaiko_Main.ActiveRowIndex, enmCol.SoukoRm).Value, String).Trim
                 '// 寸法１
-                .SUNPOU_1 = CType(spdZaiko.ActiveSheet.Cells(spdZaiko_Main.ActiveRowIndex, enmCol.Sunppou_1).Value, Decimal)
+                .SUNPOU_1 = CType(spdZaiko.ActiveSheet.Cells(spdZaiko_Main.ActiveRowIndex, enmCol.Sunpou_1).Value, Decimal)
                 '// 寸法２
-                .SUNPOU_2 = CType(spdZaiko.ActiveSheet.Cells(spdZaiko_Main.ActiveRowIndex, enmCol.Sunppou_2).Value, Decimal)
+                .SUNPOU_2 = CType(spdZaiko.ActiveSheet.Cells(spdZaiko_Main.ActiveRowIndex, enmCol.Sunpou_2).Value, Decimal)
                 '// 寸法３
-                .SUNPOU_3 = CType(spdZaiko.ActiveSheet.Cells(spdZaiko_Main.ActiveRowIndex, enmCol.Sunppou_3).Value, Decimal)
+                .SUNPOU_3 = CType(spdZaiko.ActiveSheet.Cells(spdZaiko_Main.ActiveRowIndex, enmCol.Sunpou_3).Value, Decimal)
                 '// 長さ
-                .SUNPOU_4 = CType(spdZaiko.ActiveSheet.Cells(spdZaiko_Main.ActiveRowIndex, enmCol.Sunppou_4).Value, Decimal)
+                .SUNPOU_4 = CType(spdZaiko.ActiveSheet.Cells(spdZaiko_Main.ActiveRowIndex, enmCol.Sunpou_4).Value, Decimal)
 
                 ' IsSelected and DialogResult OK together tell the caller that m_ZaikoInfo now
                 ' holds the chosen row.
