@@ -339,26 +339,26 @@ Public Class FRM_FK13_ZAIKO
                     ' then overwrite columns 1 to 8. Reversing the order would leave every cell as
                     ' text.
                     .Cells(RIndex, 0, RIndex, 9).StyleName = C_STYLENAME_TEXT
-                    .Cells(RIndex, 1, RIndex, 4).StyleName = C_STYLENAME_SUNPOU
-                    .Cells(RIndex, 5).StyleName = C_STYLENAME_SUR
-                    .Cells(RIndex, 6).StyleName = C_STYLENAME_SUR
-                    .Cells(RIndex, 7).StyleName = C_STYLENAME_JUR
-                    .Cells(RIndex, 8).StyleName = C_STYLENAME_JUR
-                    .Cells(RIndex, 0).Text = WK_ZaikoInfo.Soukoinfo.SOUKO_RM.Trim
-                    .Cells(RIndex, 1).Value = WK_ZaikoInfo.SUNPOU_1
-                    .Cells(RIndex, 2).Value = WK_ZaikoInfo.SUNPOU_2
-                    .Cells(RIndex, 3).Value = WK_ZaikoInfo.SUNPOU_3
-                    .Cells(RIndex, 4).Value = WK_ZaikoInfo.SUNPOU_4
-                    .Cells(RIndex, 5).Value = WK_ZaikoInfo.JITU_INSU                '// 実在庫員数
+                    .Cells(RIndex, enmCol.Sunpou_1, RIndex, enmCol.Sunpou_4).StyleName = C_STYLENAME_SUNPOU
+                    .Cells(RIndex, enmCol.Jitu_Insu).StyleName = C_STYLENAME_SUR
+                    .Cells(RIndex, enmCol.Yuko_Insu).StyleName = C_STYLENAME_SUR
+                    .Cells(RIndex, enmCol.Jitu_Jur).StyleName = C_STYLENAME_JUR
+                    .Cells(RIndex, enmCol.Yuko_Jur).StyleName = C_STYLENAME_JUR
+                    .Cells(RIndex, enmCol.SoukoRm).Text = WK_ZaikoInfo.Soukoinfo.SOUKO_RM.Trim
+                    .Cells(RIndex, enmCol.Sunpou_1).Value = WK_ZaikoInfo.SUNPOU_1
+                    .Cells(RIndex, enmCol.Sunpou_2).Value = WK_ZaikoInfo.SUNPOU_2
+                    .Cells(RIndex, enmCol.Sunpou_3).Value = WK_ZaikoInfo.SUNPOU_3
+                    .Cells(RIndex, enmCol.Sunpou_4).Value = WK_ZaikoInfo.SUNPOU_4
+                    .Cells(RIndex, enmCol.Jitu_Insu).Value = WK_ZaikoInfo.JITU_INSU                '// 実在庫員数
                     ' Available count is shown as YUKO_INSU plus JITU_INSU, so YUKO_INSU acts as a
                     ' change on top of actual stock. For example, 10 actual plus -3 gives 7.
-                    .Cells(RIndex, 6).Value = WK_ZaikoInfo.YUKO_INSU + WK_ZaikoInfo.JITU_INSU   '// 有効在庫員数
-                    .Cells(RIndex, 7).Value = WK_ZaikoInfo.JITU_JUR                '// 実在庫重量
+                    .Cells(RIndex, enmCol.Yuko_Insu).Value = WK_ZaikoInfo.YUKO_INSU + WK_ZaikoInfo.JITU_INSU   '// 有効在庫員数
+                    .Cells(RIndex, enmCol.Jitu_Jur).Value = WK_ZaikoInfo.JITU_JUR                '// 実在庫重量
                     ' Available weight is built the same way as the count: YUKO_JUR added to
                     ' JITU_JUR.
-                    .Cells(RIndex, 8).Value = WK_ZaikoInfo.YUKO_JUR + WK_ZaikoInfo.JITU_JUR  '// 有効在庫重量
+                    .Cells(RIndex, enmCol.Yuko_Jur).Value = WK_ZaikoInfo.YUKO_JUR + WK_ZaikoInfo.JITU_JUR  '// 有効在庫重量
                     ' The hidden column keeps the warehouse code so btnSelect can return it.
-                    .Cells(RIndex, 9).Text = WK_ZaikoInfo.Soukoinfo.SOUKO_CD.Trim     '// 倉庫コード
+                    .Cells(RIndex, enmCol.SoukoCd).Text = WK_ZaikoInfo.Soukoinfo.SOUKO_CD.Trim     '// 倉庫コード
                 End With
 
             Next
