@@ -814,9 +814,9 @@ Public Module SpdComm2
 
                                 Dim bAddRight As Boolean
                                 Dim bAddBottom As Boolean
-                                Dim PI_FldIdx As Integer
-                                For PI_FldIdx = 0 To PI_SpdInfo.FldCnt_Dsp - 1
-                                    With PI_SpdInfo.Fld(PI_FldIdx)
+                                Dim wFldIdx As Integer
+                                For wFldIdx = 0 To PI_SpdInfo.FldCnt_Dsp - 1
+                                    With PI_SpdInfo.Fld(wFldIdx)
                                         'セル結合をする項目を走査
                                         If .ColSpan > 1 OrElse .RowSpan > 1 Then
                                             bAddRight = False
