@@ -363,20 +363,20 @@ Partial Public Class ProcessingInputForm
         '********************************************************************************
         CheckHyojiPG = -255
 
-        Dim PI_TargetPgWinHwnd As IntPtr
+        Dim wTargetPgWinHwnd As IntPtr
         Dim ret As DialogResult
         Try
             PO_ErrMsg = ""
 
             Do
                 'キック先PGが表示中かをチェックする
-                Select Case FK01_FncCheckHyojiPG(PI_TargetPgId, PI_TargetPgWinHwnd, PO_ErrMsg)
+                Select Case FK01_FncCheckHyojiPG(PI_TargetPgId, wTargetPgWinHwnd, PO_ErrMsg)
                     Case 0
                         '正常終了
                         Exit Do
                     Case 15
                         'キック先PGが表示中の場合、その画面を最前面に表示
-                        If FK01_FncToTopGamen(PI_TargetPgWinHwnd, PO_ErrMsg) < 0 Then
+                        If FK01_FncToTopGamen(wTargetPgWinHwnd, PO_ErrMsg) < 0 Then
                             Exit Function
                         End If
                     Case Else
