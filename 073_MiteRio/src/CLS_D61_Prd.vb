@@ -254,370 +254,370 @@ error_exit:
   ''' 読込み用Sql生成
   ''' </summary>
   Private Function MakeSqlRead(Optional ByVal PI_GetHdOnly As Boolean = False) As String
-    Dim abcSb As New StringBuilder()
-    abcSb.Length = 0
-    abcSb.AppendLine("SELECT ")
-    abcSb.AppendLine(" PH.KAISYA_CD, ")
-    abcSb.AppendLine(" PH.DATA_NO, ")
-    abcSb.AppendLine(" PH.SETL_YMD, ")
-    abcSb.AppendLine(" PH.MON_SIMYMD, ")
-    abcSb.AppendLine(" PH.DEN_YMD, ")
-    abcSb.AppendLine(" PH.DEN_NO, ")
-    abcSb.AppendLine(" PH.JDATA_NO, ")
-    abcSb.AppendLine(" PH.JYU_NO, ")
-    abcSb.AppendLine(" PH.JMEI_SEQ, ")
-    abcSb.AppendLine(" PH.TAN_CD, ")
-    abcSb.AppendLine(" PH.BUKA_CD, ")
-    abcSb.AppendLine(" PH.JIGYOU_CD, ")
+    Dim sbSql As New StringBuilder()
+    sbSql.Length = 0
+    sbSql.AppendLine("SELECT ")
+    sbSql.AppendLine(" PH.KAISYA_CD, ")
+    sbSql.AppendLine(" PH.DATA_NO, ")
+    sbSql.AppendLine(" PH.SETL_YMD, ")
+    sbSql.AppendLine(" PH.MON_SIMYMD, ")
+    sbSql.AppendLine(" PH.DEN_YMD, ")
+    sbSql.AppendLine(" PH.DEN_NO, ")
+    sbSql.AppendLine(" PH.JDATA_NO, ")
+    sbSql.AppendLine(" PH.JYU_NO, ")
+    sbSql.AppendLine(" PH.JMEI_SEQ, ")
+    sbSql.AppendLine(" PH.TAN_CD, ")
+    sbSql.AppendLine(" PH.BUKA_CD, ")
+    sbSql.AppendLine(" PH.JIGYOU_CD, ")
     '↓↓↓ #5787 20171221
-    abcSb.AppendLine(" PH.KANSEIHIN_CD, ")
-    abcSb.AppendLine(" PH.SUNPOU_1 AS Hd_SUNPOU_1, ")
-    abcSb.AppendLine(" PH.SUNPOU_2 AS Hd_SUNPOU_2, ")
-    abcSb.AppendLine(" PH.SUNPOU_3 AS Hd_SUNPOU_3, ")
-    abcSb.AppendLine(" PH.SUNPOU_4 AS Hd_SUNPOU_4, ")
-    abcSb.AppendLine(" PH.LOT_RENBAN AS Hd_LOT_RENBAN, ")
-    abcSb.AppendLine(" PH.LOT_NO AS Hd_LOT_NO, ")
+    sbSql.AppendLine(" PH.KANSEIHIN_CD, ")
+    sbSql.AppendLine(" PH.SUNPOU_1 AS Hd_SUNPOU_1, ")
+    sbSql.AppendLine(" PH.SUNPOU_2 AS Hd_SUNPOU_2, ")
+    sbSql.AppendLine(" PH.SUNPOU_3 AS Hd_SUNPOU_3, ")
+    sbSql.AppendLine(" PH.SUNPOU_4 AS Hd_SUNPOU_4, ")
+    sbSql.AppendLine(" PH.LOT_RENBAN AS Hd_LOT_RENBAN, ")
+    sbSql.AppendLine(" PH.LOT_NO AS Hd_LOT_NO, ")
     '↑↑↑ #5787 20171221
-    abcSb.AppendLine(" PH.SOUKO_CD, ")
-    abcSb.AppendLine(" PH.TANI_JUR, ")
-    abcSb.AppendLine(" PH.INSU, ")
-    abcSb.AppendLine(" PH.JUR, ")
+    sbSql.AppendLine(" PH.SOUKO_CD, ")
+    sbSql.AppendLine(" PH.TANI_JUR, ")
+    sbSql.AppendLine(" PH.INSU, ")
+    sbSql.AppendLine(" PH.JUR, ")
     '2019.12.09 課題No.73：フォーム作製-数値を２度押下した時のロジックの修正　-Start-"
-    abcSb.AppendLine(" PH.SUR_TANKA, ")
-    abcSb.AppendLine(" PH.JUR_TANKA, ")
+    sbSql.AppendLine(" PH.SUR_TANKA, ")
+    sbSql.AppendLine(" PH.JUR_TANKA, ")
     '2019.12.09 課題No.73：フォーム作製-数値を２度押下した時のロジックの修正　-End-"
-    abcSb.AppendLine(" KIN, ")
-    abcSb.AppendLine(" PH.PRD_STATE, ")
-    abcSb.AppendLine(" PH.YOTEI_YMD, ")
-    abcSb.AppendLine(" PH.START_YMD, ")
-    abcSb.AppendLine(" PH.END_YMD, ")
-    abcSb.AppendLine(" PH.MEMO, ")
-    abcSb.AppendLine(" PH.CHECK_FL, ")
-    abcSb.AppendLine(" PH.DEN_FL, ")
-    abcSb.AppendLine(" PH.LINE_CNT, ")
+    sbSql.AppendLine(" KIN, ")
+    sbSql.AppendLine(" PH.PRD_STATE, ")
+    sbSql.AppendLine(" PH.YOTEI_YMD, ")
+    sbSql.AppendLine(" PH.START_YMD, ")
+    sbSql.AppendLine(" PH.END_YMD, ")
+    sbSql.AppendLine(" PH.MEMO, ")
+    sbSql.AppendLine(" PH.CHECK_FL, ")
+    sbSql.AppendLine(" PH.DEN_FL, ")
+    sbSql.AppendLine(" PH.LINE_CNT, ")
     '2013.03.xx INSERT START
-    abcSb.AppendLine(" PH.MNT_PG_ID, ") 'メンテナンス Programe Id
-    abcSb.AppendLine(" PH.MNT_PC_NM, ") 'メンテナンス PC名
-    abcSb.AppendLine(" PH.TRK_YMD, ") '登録/更新年月日
-    abcSb.AppendLine(" PH.MNT_YMD, ") '最終メンテナンス年月日
-    abcSb.AppendLine(" PH.CHG_YMD, ") '最終変更年月日
-    abcSb.AppendLine(" PH.INPMAN, ") '入力者
-    abcSb.AppendLine(" PH.CNTER, ") 'カウンタ
+    sbSql.AppendLine(" PH.MNT_PG_ID, ") 'メンテナンス Programe Id
+    sbSql.AppendLine(" PH.MNT_PC_NM, ") 'メンテナンス PC名
+    sbSql.AppendLine(" PH.TRK_YMD, ") '登録/更新年月日
+    sbSql.AppendLine(" PH.MNT_YMD, ") '最終メンテナンス年月日
+    sbSql.AppendLine(" PH.CHG_YMD, ") '最終変更年月日
+    sbSql.AppendLine(" PH.INPMAN, ") '入力者
+    sbSql.AppendLine(" PH.CNTER, ") 'カウンタ
     '2013.03.xx INSERT END
 
     '↓↓↓ #5787,#6622 20171224
     If PI_GetHdOnly = False Then
-      abcSb.AppendLine(" PB.MEI_SEQ, ")
-      abcSb.AppendLine(" PB.LINE_NO, ")
-      abcSb.AppendLine(" PB.K_SOUKO_CD, ")
-      abcSb.AppendLine(" PB.Z_SOUKO_CD, ")
-      abcSb.AppendLine(" PB.N_SOUKO_CD, ")
-      abcSb.AppendLine(" PB.HIN_CD, ")
+      sbSql.AppendLine(" PB.MEI_SEQ, ")
+      sbSql.AppendLine(" PB.LINE_NO, ")
+      sbSql.AppendLine(" PB.K_SOUKO_CD, ")
+      sbSql.AppendLine(" PB.Z_SOUKO_CD, ")
+      sbSql.AppendLine(" PB.N_SOUKO_CD, ")
+      sbSql.AppendLine(" PB.HIN_CD, ")
       '↓↓↓ #5787 20171226
-      abcSb.AppendLine(" PB.K_SUNPOU_1, ")
-      abcSb.AppendLine(" PB.K_SUNPOU_2, ")
-      abcSb.AppendLine(" PB.K_SUNPOU_3, ")
-      abcSb.AppendLine(" PB.K_SUNPOU_4, ")
-      abcSb.AppendLine(" PB.Z_SUNPOU_1, ")
-      abcSb.AppendLine(" PB.Z_SUNPOU_2, ")
-      abcSb.AppendLine(" PB.Z_SUNPOU_3, ")
-      abcSb.AppendLine(" PB.Z_SUNPOU_4, ")
-      abcSb.AppendLine(" PB.N_SUNPOU_1, ")
-      abcSb.AppendLine(" PB.N_SUNPOU_2, ")
-      abcSb.AppendLine(" PB.N_SUNPOU_3, ")
-      abcSb.AppendLine(" PB.N_SUNPOU_4, ")
+      sbSql.AppendLine(" PB.K_SUNPOU_1, ")
+      sbSql.AppendLine(" PB.K_SUNPOU_2, ")
+      sbSql.AppendLine(" PB.K_SUNPOU_3, ")
+      sbSql.AppendLine(" PB.K_SUNPOU_4, ")
+      sbSql.AppendLine(" PB.Z_SUNPOU_1, ")
+      sbSql.AppendLine(" PB.Z_SUNPOU_2, ")
+      sbSql.AppendLine(" PB.Z_SUNPOU_3, ")
+      sbSql.AppendLine(" PB.Z_SUNPOU_4, ")
+      sbSql.AppendLine(" PB.N_SUNPOU_1, ")
+      sbSql.AppendLine(" PB.N_SUNPOU_2, ")
+      sbSql.AppendLine(" PB.N_SUNPOU_3, ")
+      sbSql.AppendLine(" PB.N_SUNPOU_4, ")
       '↑↑↑ #5787 20171226
-      abcSb.AppendLine(" PB.K_TANI_JUR, ")
-      abcSb.AppendLine(" PB.Z_TANI_JUR, ")
-      abcSb.AppendLine(" PB.N_TANI_JUR, ")
-      abcSb.AppendLine(" PB.LOT_RENBAN, ")
-      abcSb.AppendLine(" PB.LOT_NO, ")
+      sbSql.AppendLine(" PB.K_TANI_JUR, ")
+      sbSql.AppendLine(" PB.Z_TANI_JUR, ")
+      sbSql.AppendLine(" PB.N_TANI_JUR, ")
+      sbSql.AppendLine(" PB.LOT_RENBAN, ")
+      sbSql.AppendLine(" PB.LOT_NO, ")
 
-      abcSb.AppendLine(" PB.HIN_NM1, ")
+      sbSql.AppendLine(" PB.HIN_NM1, ")
       '↓↓↓ #5787 20171226
-      abcSb.AppendLine(" PB.KIKAKU, ")
+      sbSql.AppendLine(" PB.KIKAKU, ")
       '↑↑↑ #5787 20171226
       '↑↑↑ #6622 20171224
-      abcSb.AppendLine(" PB.K_KOUSEI_INSU, ")
-      abcSb.AppendLine(" PB.K_INSU, ")
-      abcSb.AppendLine(" PB.Z_INSU, ")
-      abcSb.AppendLine(" PB.N_INSU, ")
-      abcSb.AppendLine(" PB.K_JUR, ")
-      abcSb.AppendLine(" PB.Z_JUR, ")
-      abcSb.AppendLine(" PB.N_JUR, ")
-      abcSb.AppendLine(" PB.TANI_NM, ")
-      abcSb.AppendLine(" PB.K_G_TANKA_KBN, ")
-      abcSb.AppendLine(" PB.Z_G_TANKA_KBN, ")
-      abcSb.AppendLine(" PB.N_G_TANKA_KBN, ")
+      sbSql.AppendLine(" PB.K_KOUSEI_INSU, ")
+      sbSql.AppendLine(" PB.K_INSU, ")
+      sbSql.AppendLine(" PB.Z_INSU, ")
+      sbSql.AppendLine(" PB.N_INSU, ")
+      sbSql.AppendLine(" PB.K_JUR, ")
+      sbSql.AppendLine(" PB.Z_JUR, ")
+      sbSql.AppendLine(" PB.N_JUR, ")
+      sbSql.AppendLine(" PB.TANI_NM, ")
+      sbSql.AppendLine(" PB.K_G_TANKA_KBN, ")
+      sbSql.AppendLine(" PB.Z_G_TANKA_KBN, ")
+      sbSql.AppendLine(" PB.N_G_TANKA_KBN, ")
       '2015.03.xx INSERT START
-      abcSb.AppendLine(" PB.K_TANKA, ")
-      abcSb.AppendLine(" PB.Z_TANKA, ")
-      abcSb.AppendLine(" PB.N_TANKA, ")
+      sbSql.AppendLine(" PB.K_TANKA, ")
+      sbSql.AppendLine(" PB.Z_TANKA, ")
+      sbSql.AppendLine(" PB.N_TANKA, ")
       '2015.03.xx INSERT END
 
-      abcSb.AppendLine(" PB.K_KIN, ")
-      abcSb.AppendLine(" PB.Z_KIN, ")
-      abcSb.AppendLine(" PB.N_KIN, ")
-      abcSb.AppendLine(" PB.BIKOU, ")
-      abcSb.AppendLine(" PB.SIRSK_CD, ")
+      sbSql.AppendLine(" PB.K_KIN, ")
+      sbSql.AppendLine(" PB.Z_KIN, ")
+      sbSql.AppendLine(" PB.N_KIN, ")
+      sbSql.AppendLine(" PB.BIKOU, ")
+      sbSql.AppendLine(" PB.SIRSK_CD, ")
 
-      abcSb.AppendLine(" PB.CHECK_MK, ")
+      sbSql.AppendLine(" PB.CHECK_MK, ")
 
-      abcSb.AppendLine(" PB.HIN_SYU_CD, ")
+      sbSql.AppendLine(" PB.HIN_SYU_CD, ")
 
       '2013.03.xx INSERT START
-      abcSb.AppendLine(" PB.HDATA_NO, ") '発注データ№
-      abcSb.AppendLine(" PB.HTU_NO, ") '発注№
+      sbSql.AppendLine(" PB.HDATA_NO, ") '発注データ№
+      sbSql.AppendLine(" PB.HTU_NO, ") '発注№
       '2013.03.xx INSERT END
 
       '2013.04.xx INSERT START
-      abcSb.AppendLine(" PB.TRK_YMD AS Bd_TRK_YMD, ") '登録/更新年月日
-      abcSb.AppendLine(" PB.MNT_YMD AS Bd_MNT_YMD, ") '最終メンテナンス年月日
-      abcSb.AppendLine(" PB.CHG_YMD AS Bd_CHG_YMD, ") '最終変更年月日
-      abcSb.AppendLine(" PB.INPMAN AS Bd_INPMAN, ") '入力者
-      abcSb.AppendLine(" PB.CNTER AS Bd_CNTER, ") 'カウンタ
+      sbSql.AppendLine(" PB.TRK_YMD AS Bd_TRK_YMD, ") '登録/更新年月日
+      sbSql.AppendLine(" PB.MNT_YMD AS Bd_MNT_YMD, ") '最終メンテナンス年月日
+      sbSql.AppendLine(" PB.CHG_YMD AS Bd_CHG_YMD, ") '最終変更年月日
+      sbSql.AppendLine(" PB.INPMAN AS Bd_INPMAN, ") '入力者
+      sbSql.AppendLine(" PB.CNTER AS Bd_CNTER, ") 'カウンタ
       '2013.04.xx INSERT END
 
 
       '↓↓↓ #5787 20171226
-      abcSb.AppendLine(" ISNULL(R33.LOT_SUR_GENTANKA, 0) AS LOT_SUR_GENTANKA, ")
-      abcSb.AppendLine(" ISNULL(R33.LOT_JUR_GENTANKA, 0) AS LOT_JUR_GENTANKA, ")
-      abcSb.AppendLine(" ISNULL(D22_G.RelayHtuMeiCnt, 0) AS RelayHtuMeiCnt, ")
+      sbSql.AppendLine(" ISNULL(R33.LOT_SUR_GENTANKA, 0) AS LOT_SUR_GENTANKA, ")
+      sbSql.AppendLine(" ISNULL(R33.LOT_JUR_GENTANKA, 0) AS LOT_JUR_GENTANKA, ")
+      sbSql.AppendLine(" ISNULL(D22_G.RelayHtuMeiCnt, 0) AS RelayHtuMeiCnt, ")
       '↑↑↑ #5787 20171226
 
     End If
     '↑↑↑ #5787,#6622 20171224
 
-    abcSb.AppendLine(" ISNULL(JH.CNTER, '') AS CNTER_Jyu, ")
+    sbSql.AppendLine(" ISNULL(JH.CNTER, '') AS CNTER_Jyu, ")
     '2016.05.xx INSERT START
-    abcSb.AppendLine(" ISNULL(TN.TAN_RM, '') AS TAN_RM, ") '担当名)
-    abcSb.AppendLine(" ISNULL(JG.JIGYOU_RM, '') AS JIGYOU_RM, ") '事業所名)
+    sbSql.AppendLine(" ISNULL(TN.TAN_RM, '') AS TAN_RM, ") '担当名)
+    sbSql.AppendLine(" ISNULL(JG.JIGYOU_RM, '') AS JIGYOU_RM, ") '事業所名)
     '2016.05.xx INSERT END
     '#5199 add start
-    abcSb.AppendLine(" ISNULL(M52_Hd.HIN_NM, '') AS KANSEIHIN_NM1, ")
-    abcSb.AppendLine(" ISNULL(M52_Hd.HIN_NM2, '') AS KANSEIHIN_NM2, ")
+    sbSql.AppendLine(" ISNULL(M52_Hd.HIN_NM, '') AS KANSEIHIN_NM1, ")
+    sbSql.AppendLine(" ISNULL(M52_Hd.HIN_NM2, '') AS KANSEIHIN_NM2, ")
     '#5199 add end
     '#5782 add start
-    abcSb.AppendLine(" ISNULL(M29_INP.TAN_RM, '') AS INPMAN_RM, ")
-    abcSb.AppendLine(" ISNULL(M50_Hd.SOUKO_RM, '') AS Hd_SOUKO_RM, ")
+    sbSql.AppendLine(" ISNULL(M29_INP.TAN_RM, '') AS INPMAN_RM, ")
+    sbSql.AppendLine(" ISNULL(M50_Hd.SOUKO_RM, '') AS Hd_SOUKO_RM, ")
     '#5782 add end
 
     '#7024 add start
-    abcSb.AppendLine(" ISNULL(LOT_CNT.KanseihinLotCnt, 0) AS KanseihinLotCnt ")
+    sbSql.AppendLine(" ISNULL(LOT_CNT.KanseihinLotCnt, 0) AS KanseihinLotCnt ")
     '#7024 add end
 
-    abcSb.AppendLine(" FROM ")
-    abcSb.AppendLine(" D61_PRD_HD AS PH ")
+    sbSql.AppendLine(" FROM ")
+    sbSql.AppendLine(" D61_PRD_HD AS PH ")
 
     '↓↓↓ #5787 20171226
     If PI_GetHdOnly = False Then
-      abcSb.AppendLine(" INNER JOIN D62_PRD_BD AS PB ON ")
-      abcSb.AppendLine("   PB.DATA_NO = PH.DATA_NO AND ")
-      abcSb.AppendLine("   PB.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
-      abcSb.AppendLine(" LEFT JOIN 　")
-      abcSb.AppendLine(" (　")
-      abcSb.AppendLine(" SELECT LOT_RENBAN,LOT_SUR_GENTANKA,LOT_JUR_GENTANKA FROM R33_LOT　")
-      abcSb.AppendLine(" WHERE LOT_IN_YMD <> '' AND LOT_RENBAN <> 0 AND KAISYA_CD='" & FK01.gstrKaiCd & "'　")
-      abcSb.AppendLine(" ) AS R33 ON 　")
-      abcSb.AppendLine(" R33.LOT_RENBAN = PB.LOT_RENBAN　")
-      abcSb.AppendLine(" LEFT JOIN ")
-      abcSb.AppendLine("  (")
-      abcSb.AppendLine()
-      abcSb.AppendLine("--- 発注ボディ_集計 ")
-      abcSb.AppendLine("SELECT ")
-      abcSb.AppendLine(" D62.KAISYA_CD, D62.DATA_NO, D62.MEI_SEQ, ")
-      abcSb.AppendLine(" COUNT(D22.HMEI_SEQ) AS RelayHtuMeiCnt ")
-      abcSb.AppendLine("FROM ")
-      abcSb.AppendLine(" D61_PRD_HD AS D61 ")
-      abcSb.AppendLine(" INNER JOIN D62_PRD_BD AS D62 ON ")
-      abcSb.AppendLine("  (D61.KAISYA_CD = D62.KAISYA_CD AND ")
-      abcSb.AppendLine("   D61.DATA_NO = D62.DATA_NO) ")
-      abcSb.AppendLine(" INNER JOIN D22_HTU_BD AS D22 ON ")
-      abcSb.AppendLine("  (D62.KAISYA_CD = D22.KAISYA_CD AND ")
-      abcSb.AppendLine("   D62.DATA_NO = D22.PDATA_NO AND ")
-      abcSb.AppendLine("   D62.MEI_SEQ = D22.PMEI_SEQ) ")
-      abcSb.AppendLine("WHERE ")
+      sbSql.AppendLine(" INNER JOIN D62_PRD_BD AS PB ON ")
+      sbSql.AppendLine("   PB.DATA_NO = PH.DATA_NO AND ")
+      sbSql.AppendLine("   PB.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
+      sbSql.AppendLine(" LEFT JOIN 　")
+      sbSql.AppendLine(" (　")
+      sbSql.AppendLine(" SELECT LOT_RENBAN,LOT_SUR_GENTANKA,LOT_JUR_GENTANKA FROM R33_LOT　")
+      sbSql.AppendLine(" WHERE LOT_IN_YMD <> '' AND LOT_RENBAN <> 0 AND KAISYA_CD='" & FK01.gstrKaiCd & "'　")
+      sbSql.AppendLine(" ) AS R33 ON 　")
+      sbSql.AppendLine(" R33.LOT_RENBAN = PB.LOT_RENBAN　")
+      sbSql.AppendLine(" LEFT JOIN ")
+      sbSql.AppendLine("  (")
+      sbSql.AppendLine()
+      sbSql.AppendLine("--- 発注ボディ_集計 ")
+      sbSql.AppendLine("SELECT ")
+      sbSql.AppendLine(" D62.KAISYA_CD, D62.DATA_NO, D62.MEI_SEQ, ")
+      sbSql.AppendLine(" COUNT(D22.HMEI_SEQ) AS RelayHtuMeiCnt ")
+      sbSql.AppendLine("FROM ")
+      sbSql.AppendLine(" D61_PRD_HD AS D61 ")
+      sbSql.AppendLine(" INNER JOIN D62_PRD_BD AS D62 ON ")
+      sbSql.AppendLine("  (D61.KAISYA_CD = D62.KAISYA_CD AND ")
+      sbSql.AppendLine("   D61.DATA_NO = D62.DATA_NO) ")
+      sbSql.AppendLine(" INNER JOIN D22_HTU_BD AS D22 ON ")
+      sbSql.AppendLine("  (D62.KAISYA_CD = D22.KAISYA_CD AND ")
+      sbSql.AppendLine("   D62.DATA_NO = D22.PDATA_NO AND ")
+      sbSql.AppendLine("   D62.MEI_SEQ = D22.PMEI_SEQ) ")
+      sbSql.AppendLine("WHERE ")
       If m_Joken.DataNo_Fr <> 0 Then
-        abcSb.AppendLine(" D61.DATA_NO >= " & CStr(m_Joken.DataNo_Fr) & " AND ")
+        sbSql.AppendLine(" D61.DATA_NO >= " & CStr(m_Joken.DataNo_Fr) & " AND ")
       End If
       If m_Joken.DataNo_To <> 0 Then
-        abcSb.AppendLine(" D61.DATA_NO <= " & CStr(m_Joken.DataNo_To) & " AND ")
+        sbSql.AppendLine(" D61.DATA_NO <= " & CStr(m_Joken.DataNo_To) & " AND ")
       End If
-      abcSb.AppendLine(" D61.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
-      abcSb.AppendLine("GROUP BY ")
-      abcSb.AppendLine(" D62.KAISYA_CD, D62.DATA_NO, D62.MEI_SEQ ")
-      abcSb.AppendLine()
-      abcSb.AppendLine("  ) AS D22_G ON ")
-      abcSb.AppendLine("  (PB.KAISYA_CD = D22_G.KAISYA_CD AND ")
-      abcSb.AppendLine("   PB.DATA_NO = D22_G.DATA_NO AND ")
-      abcSb.AppendLine("   PB.MEI_SEQ = D22_G.MEI_SEQ) ")
+      sbSql.AppendLine(" D61.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
+      sbSql.AppendLine("GROUP BY ")
+      sbSql.AppendLine(" D62.KAISYA_CD, D62.DATA_NO, D62.MEI_SEQ ")
+      sbSql.AppendLine()
+      sbSql.AppendLine("  ) AS D22_G ON ")
+      sbSql.AppendLine("  (PB.KAISYA_CD = D22_G.KAISYA_CD AND ")
+      sbSql.AppendLine("   PB.DATA_NO = D22_G.DATA_NO AND ")
+      sbSql.AppendLine("   PB.MEI_SEQ = D22_G.MEI_SEQ) ")
       '↑↑↑ #5787 20171226
     End If
 
-    abcSb.AppendLine(" LEFT JOIN D06_JYU_HD AS JH ON ")
-    abcSb.AppendLine("   JH.JDATA_NO = PH.JDATA_NO AND ")
-    abcSb.AppendLine("   JH.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
+    sbSql.AppendLine(" LEFT JOIN D06_JYU_HD AS JH ON ")
+    sbSql.AppendLine("   JH.JDATA_NO = PH.JDATA_NO AND ")
+    sbSql.AppendLine("   JH.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
-    abcSb.AppendLine(" LEFT JOIN M29_TANTO AS TN ON ")
-    abcSb.AppendLine("   TN.TAN_CD = PH.TAN_CD AND ")
-    abcSb.AppendLine("   TN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
+    sbSql.AppendLine(" LEFT JOIN M29_TANTO AS TN ON ")
+    sbSql.AppendLine("   TN.TAN_CD = PH.TAN_CD AND ")
+    sbSql.AppendLine("   TN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
-    abcSb.AppendLine(" LEFT JOIN M20_JIGYOUSYO AS JG ON ")
-    abcSb.AppendLine("   JG.JIGYOU_CD = PH.JIGYOU_CD AND ")
-    abcSb.AppendLine("   JG.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
+    sbSql.AppendLine(" LEFT JOIN M20_JIGYOUSYO AS JG ON ")
+    sbSql.AppendLine("   JG.JIGYOU_CD = PH.JIGYOU_CD AND ")
+    sbSql.AppendLine("   JG.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
 
     '#5782 add start
-    abcSb.AppendLine(" LEFT JOIN M29_TANTO AS M29_INP ON ")
-    abcSb.AppendLine("   M29_INP.TAN_CD = PH.INPMAN AND ")
-    abcSb.AppendLine("   M29_INP.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
+    sbSql.AppendLine(" LEFT JOIN M29_TANTO AS M29_INP ON ")
+    sbSql.AppendLine("   M29_INP.TAN_CD = PH.INPMAN AND ")
+    sbSql.AppendLine("   M29_INP.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
 
-    abcSb.AppendLine(" LEFT JOIN M50_SOUKO AS M50_Hd ON ")
-    abcSb.AppendLine("   M50_Hd.SOUKO_CD = PH.SOUKO_CD AND ")
-    abcSb.AppendLine("   M50_Hd.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
+    sbSql.AppendLine(" LEFT JOIN M50_SOUKO AS M50_Hd ON ")
+    sbSql.AppendLine("   M50_Hd.SOUKO_CD = PH.SOUKO_CD AND ")
+    sbSql.AppendLine("   M50_Hd.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
     '#5782 add end
 
     '#5199 add start
-    abcSb.AppendLine(" LEFT JOIN M52_HIN AS M52_Hd ON ")
-    abcSb.AppendLine("   M52_Hd.HIN_CD = PH.KANSEIHIN_CD AND ")
-    abcSb.AppendLine("   M52_Hd.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
+    sbSql.AppendLine(" LEFT JOIN M52_HIN AS M52_Hd ON ")
+    sbSql.AppendLine("   M52_Hd.HIN_CD = PH.KANSEIHIN_CD AND ")
+    sbSql.AppendLine("   M52_Hd.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
     '#5199 add end
 
     '#7024 add start
-    abcSb.AppendLine("--完成品LOT引当件数集計 ")
-    abcSb.AppendLine("   LEFT JOIN ")
-    abcSb.AppendLine("   ( ")
-    abcSb.AppendLine("   SELECT R31.LOT_RENBAN,COUNT(R31.LOT_RENBAN)  AS KanseihinLotCnt  ")
-    abcSb.AppendLine("   FROM  ")
-    abcSb.AppendLine("   R31_SOUKO_HIN AS R31  ")
+    sbSql.AppendLine("--完成品LOT引当件数集計 ")
+    sbSql.AppendLine("   LEFT JOIN ")
+    sbSql.AppendLine("   ( ")
+    sbSql.AppendLine("   SELECT R31.LOT_RENBAN,COUNT(R31.LOT_RENBAN)  AS KanseihinLotCnt  ")
+    sbSql.AppendLine("   FROM  ")
+    sbSql.AppendLine("   R31_SOUKO_HIN AS R31  ")
     '#7362 mod start
-    abcSb.AppendLine("   LEFT JOIN D61_PRD_HD AS D61 ON ")
+    sbSql.AppendLine("   LEFT JOIN D61_PRD_HD AS D61 ON ")
     '#7362 mod end
-    abcSb.AppendLine("   D61.LOT_RENBAN = R31.LOT_RENBAN AND  ")
-    abcSb.AppendLine("   D61.KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
+    sbSql.AppendLine("   D61.LOT_RENBAN = R31.LOT_RENBAN AND  ")
+    sbSql.AppendLine("   D61.KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
 
     '#7362 mod start
-    abcSb.AppendLine("   LEFT JOIN R33_LOT AS R33 ON ")
-    abcSb.AppendLine("   R33.LOT_RENBAN = D61.LOT_RENBAN AND  ")
-    abcSb.AppendLine("   R33.DEN_BNR_CD = 'A' AND  ")
-    abcSb.AppendLine("   R33.DATA_NO = D61.DATA_NO AND  ")
-    abcSb.AppendLine("   R33.KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
+    sbSql.AppendLine("   LEFT JOIN R33_LOT AS R33 ON ")
+    sbSql.AppendLine("   R33.LOT_RENBAN = D61.LOT_RENBAN AND  ")
+    sbSql.AppendLine("   R33.DEN_BNR_CD = 'A' AND  ")
+    sbSql.AppendLine("   R33.DATA_NO = D61.DATA_NO AND  ")
+    sbSql.AppendLine("   R33.KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
     '#7362 mod end
 
-    abcSb.AppendLine("   WHERE ")
+    sbSql.AppendLine("   WHERE ")
     '#3988 add start
     If m_Joken.DataNo_Fr <> 0 Then
-      abcSb.AppendLine(" D61.DATA_NO >= " & CStr(m_Joken.DataNo_Fr) & " AND ")
+      sbSql.AppendLine(" D61.DATA_NO >= " & CStr(m_Joken.DataNo_Fr) & " AND ")
     End If
     If m_Joken.DataNo_To <> 0 Then
-      abcSb.AppendLine(" D61.DATA_NO <= " & CStr(m_Joken.DataNo_To) & " AND ")
+      sbSql.AppendLine(" D61.DATA_NO <= " & CStr(m_Joken.DataNo_To) & " AND ")
     End If
     '#3988 add end
-    abcSb.AppendLine("   D61.KAISYA_CD = '" & FK01.gstrKaiCd & "' AND  ")
-    abcSb.AppendLine("   (R31.LOT_RENBAN <> 0 AND R31.LOT_RENBAN = D61.LOT_RENBAN) AND  ")
+    sbSql.AppendLine("   D61.KAISYA_CD = '" & FK01.gstrKaiCd & "' AND  ")
+    sbSql.AppendLine("   (R31.LOT_RENBAN <> 0 AND R31.LOT_RENBAN = D61.LOT_RENBAN) AND  ")
     '#7078
-    abcSb.AppendLine("   NOT (R31.DENKU_CD = 'A13' AND R31.DATA_NO=" & CStr(m_Joken.DataNo_Fr) & ") AND ")
-    abcSb.AppendLine("   R31.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
-    abcSb.AppendLine("   GROUP BY  ")
-    abcSb.AppendLine("   R31.LOT_RENBAN ")
-    abcSb.AppendLine("   ) AS LOT_CNT ON  ")
-    abcSb.AppendLine("   LOT_CNT.LOT_RENBAN = PH.LOT_RENBAN ")
+    sbSql.AppendLine("   NOT (R31.DENKU_CD = 'A13' AND R31.DATA_NO=" & CStr(m_Joken.DataNo_Fr) & ") AND ")
+    sbSql.AppendLine("   R31.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
+    sbSql.AppendLine("   GROUP BY  ")
+    sbSql.AppendLine("   R31.LOT_RENBAN ")
+    sbSql.AppendLine("   ) AS LOT_CNT ON  ")
+    sbSql.AppendLine("   LOT_CNT.LOT_RENBAN = PH.LOT_RENBAN ")
     '#7024 add end
 
 
     'Where条件
-    abcSb.AppendLine(" WHERE ")
+    sbSql.AppendLine(" WHERE ")
     With m_Joken
       If .DataNo_Fr <> 0 Then
         'データNo(FROM)
-        abcSb.AppendLine(" PH.DATA_NO >= " & CStr(.DataNo_Fr) & " AND ")
+        sbSql.AppendLine(" PH.DATA_NO >= " & CStr(.DataNo_Fr) & " AND ")
       End If
 
       If .DataNo_To <> 0 Then
         'データNo(TO)
-        abcSb.AppendLine(" PH.DATA_NO <= " & CStr(.DataNo_To) & " AND ")
+        sbSql.AppendLine(" PH.DATA_NO <= " & CStr(.DataNo_To) & " AND ")
       End If
 
       If .DenNo_Fr <> "" Then
         '納品書№(FROM)
         If IsNumeric(.DenNo_Fr) = True Then
-          abcSb.AppendLine(" PH.DEN_NO >= " & CStr(CInt(.DenNo_Fr)) & " AND ")
+          sbSql.AppendLine(" PH.DEN_NO >= " & CStr(CInt(.DenNo_Fr)) & " AND ")
         Else
-          abcSb.AppendLine(" PH.DEN_NO >= '" & .DenNo_Fr.Replace("'", "''") & "' AND ")
+          sbSql.AppendLine(" PH.DEN_NO >= '" & .DenNo_Fr.Replace("'", "''") & "' AND ")
         End If
       End If
 
       If .DenNo_To <> "" Then
         '納品書№(TO)
         If IsNumeric(.DenNo_To) = True Then
-          abcSb.AppendLine(" PH.DEN_NO <= " & CStr(CInt(.DenNo_To)) & " AND ")
+          sbSql.AppendLine(" PH.DEN_NO <= " & CStr(CInt(.DenNo_To)) & " AND ")
         Else
-          abcSb.AppendLine(" PH.DEN_NO <= '" & .DenNo_To.Replace("'", "''") & "' AND ")
+          sbSql.AppendLine(" PH.DEN_NO <= '" & .DenNo_To.Replace("'", "''") & "' AND ")
         End If
       End If
 
       If .JDataNo_Fr <> 0 Then
         '受注データNo(FROM)
-        abcSb.AppendLine(" PH.JDATA_NO >= " & CStr(.JDataNo_Fr) & " AND ")
+        sbSql.AppendLine(" PH.JDATA_NO >= " & CStr(.JDataNo_Fr) & " AND ")
       End If
 
       If .JDataNo_To <> 0 Then
         '受注データNo(TO)
-        abcSb.AppendLine(" PH.JDATA_NO <> 0 AND ")
-        abcSb.AppendLine(" PH.JDATA_NO <= " & CStr(.JDataNo_To) & " AND ")
+        sbSql.AppendLine(" PH.JDATA_NO <> 0 AND ")
+        sbSql.AppendLine(" PH.JDATA_NO <= " & CStr(.JDataNo_To) & " AND ")
       End If
 
       If .TanCd <> "" Then
         '担当者コード
-        abcSb.AppendLine(" PH.TAN_CD = '" & .TanCd.Replace("'", "''") & "' AND ")
+        sbSql.AppendLine(" PH.TAN_CD = '" & .TanCd.Replace("'", "''") & "' AND ")
       End If
 
       If .DenYmd_Fr <> "" Then
         '伝票日付(FROM)
-        abcSb.AppendLine(" PH.DEN_YMD >= '" & .DenYmd_Fr.Replace("'", "''") & "' AND ")
+        sbSql.AppendLine(" PH.DEN_YMD >= '" & .DenYmd_Fr.Replace("'", "''") & "' AND ")
       End If
 
       If .DenYmd_To <> "" Then
         '伝票日付(TO)
-        abcSb.AppendLine(" PH.DEN_YMD <= '" & .DenYmd_To.Replace("'", "''") & "' AND ")
+        sbSql.AppendLine(" PH.DEN_YMD <= '" & .DenYmd_To.Replace("'", "''") & "' AND ")
       End If
 
       If .Inpman <> "" Then
         '入力者
-        abcSb.AppendLine(" PH.INPMAN = '" & .Inpman.Replace("'", "''") & "' AND ")
+        sbSql.AppendLine(" PH.INPMAN = '" & .Inpman.Replace("'", "''") & "' AND ")
       End If
 
       If .Trk_Ymd_Fr <> "" Then
         '登録年月日(FROM)
-        abcSb.AppendLine(" PH.TRK_YMD >= '" & .Trk_Ymd_Fr.Replace("'", "''") & "' AND ")
+        sbSql.AppendLine(" PH.TRK_YMD >= '" & .Trk_Ymd_Fr.Replace("'", "''") & "' AND ")
       End If
 
       If .Trk_Ymd_To <> "" Then
         '登録年月日(TO)
-        abcSb.AppendLine(" PH.TRK_YMD <= '" & .Trk_Ymd_To.Replace("'", "''") & "' AND ")
+        sbSql.AppendLine(" PH.TRK_YMD <= '" & .Trk_Ymd_To.Replace("'", "''") & "' AND ")
       End If
     End With
 
-    abcSb.AppendLine(" PH.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
+    sbSql.AppendLine(" PH.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
     'Order条件
-    abcSb.AppendLine(" ORDER BY ")
+    sbSql.AppendLine(" ORDER BY ")
     With m_Joken
       If .OrderBy = "" Then
-        abcSb.AppendLine(" PH.DATA_NO ASC ")
+        sbSql.AppendLine(" PH.DATA_NO ASC ")
         '↓↓↓ #5787,#6622 20171224
         If PI_GetHdOnly = False Then
-          abcSb.AppendLine(" , PB.LINE_NO ASC ")
+          sbSql.AppendLine(" , PB.LINE_NO ASC ")
         End If
         '↑↑↑ #5787,#6622 20171224
       Else
-        abcSb.AppendLine(" " & .OrderBy & " ")
+        sbSql.AppendLine(" " & .OrderBy & " ")
       End If
     End With
 
-    Return abcSb.ToString()
+    Return sbSql.ToString()
 
   End Function
 #End Region
