@@ -183,7 +183,7 @@ error_exit:
                         Optional ByVal PI_GetHdOnly As Boolean = False) As Integer
     Const ThisMethodName As String = "GetDenpyoLst"
     Dim strSQL As String
-    Dim abcHd As gtypPrdHd = Nothing
+    Dim prdHd As gtypPrdHd = Nothing
     GetDenpyoLst = Com01Def.RtnCode.RTN_ERR
     Dim Dba_D61 As System.Data.DataSet = Nothing
     Try
@@ -213,19 +213,19 @@ error_exit:
 
       With Dba_D61.Tables(0)
         '値セット
-        SetToStructHd(.Rows(0), abcHd)
+        SetToStructHd(.Rows(0), prdHd)
         For i As Integer = 0 To .Rows.Count - 1
           'ヘッダが変わった時点でリストへ追加
-          If CType(.Rows(i)("DATA_NO"), Integer) <> abcHd.DATA_NO Then
+          If CType(.Rows(i)("DATA_NO"), Integer) <> prdHd.DATA_NO Then
             'リストにワークセットクラスを追加
-            PO_DataList.Add(abcHd)
-            SetToStructHd(.Rows(i), abcHd)
+            PO_DataList.Add(prdHd)
+            SetToStructHd(.Rows(i), prdHd)
           End If
 
           '値セット(BD)
-          If PI_GetHdOnly = False Then SetToStructBd(.Rows(i), abcHd, Nothing)
+          If PI_GetHdOnly = False Then SetToStructBd(.Rows(i), prdHd, Nothing)
         Next
-        PO_DataList.Add(abcHd)
+        PO_DataList.Add(prdHd)
       End With
 
       GetDenpyoLst = Com01Def.RtnCode.RTN_OK
