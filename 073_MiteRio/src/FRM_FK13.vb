@@ -403,7 +403,7 @@ Partial Public Class FRM_FK13
         Dim intActiveRowIdx As Integer = -1
         Dim decJituZaiko, decHtuZan, decJyuZan, decYukoZaiko, decSouHtuZan As Decimal
         Dim decRuiJituZaiko, decRuiHtuZan, decRuiJyuZan, decRuiYukoZaiko, decRuiSouHtuZan As Decimal
-        Dim zxknTurikisakiZaiko As typZaikoInfo = Nothing
+        Dim wkZaikoInfo As typZaikoInfo = Nothing
 
         Try
             PO_ErrMsg = ""
@@ -544,34 +544,34 @@ Partial Public Class FRM_FK13
                     '------------------------
 
                     '取引条件毎のリストに入れる在庫情報に項目セット
-                    zxknTurikisakiZaiko.Initialize()
-                    zxknTurikisakiZaiko.SOUKO_CD = dtZaiko.Rows(I)("SOUKO_CD")
-                    zxknTurikisakiZaiko.SOUKO_RM = dtZaiko.Rows(I)("SOUKO_RM")
-                    zxknTurikisakiZaiko.SUNPOU_1 = dtZaiko.Rows(I)("SUNPOU_1")
-                    zxknTurikisakiZaiko.SUNPOU_2 = dtZaiko.Rows(I)("SUNPOU_2")
-                    zxknTurikisakiZaiko.SUNPOU_3 = dtZaiko.Rows(I)("SUNPOU_3")
-                    zxknTurikisakiZaiko.SUNPOU_4 = dtZaiko.Rows(I)("SUNPOU_4")
+                    wkZaikoInfo.Initialize()
+                    wkZaikoInfo.SOUKO_CD = dtZaiko.Rows(I)("SOUKO_CD")
+                    wkZaikoInfo.SOUKO_RM = dtZaiko.Rows(I)("SOUKO_RM")
+                    wkZaikoInfo.SUNPOU_1 = dtZaiko.Rows(I)("SUNPOU_1")
+                    wkZaikoInfo.SUNPOU_2 = dtZaiko.Rows(I)("SUNPOU_2")
+                    wkZaikoInfo.SUNPOU_3 = dtZaiko.Rows(I)("SUNPOU_3")
+                    wkZaikoInfo.SUNPOU_4 = dtZaiko.Rows(I)("SUNPOU_4")
                     ' Weight-managed products take the weight figures and all others take the
                     ' counts, matching the labels and decimal places set above.
                     If FK13.m_SansyoInfo.Hin_SUR_KANRI_KBN = FKDef.genmSurKanriKbn.KanriJur Then
-                        zxknTurikisakiZaiko.JITU_ZAIKO = decRuiJur  '1
-                        zxknTurikisakiZaiko.HTU_ZAN = decHtuZanJur  '2
-                        zxknTurikisakiZaiko.JYU_ZAN = decWkJyuZanJur  '3
-                        zxknTurikisakiZaiko.YUKO_ZAIKO = decWkYukoZaikoJur '4
-                        zxknTurikisakiZaiko.SOU_HTU_ZAN = decHtuZan2Jur '5
+                        wkZaikoInfo.JITU_ZAIKO = decRuiJur  '1
+                        wkZaikoInfo.HTU_ZAN = decHtuZanJur  '2
+                        wkZaikoInfo.JYU_ZAN = decWkJyuZanJur  '3
+                        wkZaikoInfo.YUKO_ZAIKO = decWkYukoZaikoJur '4
+                        wkZaikoInfo.SOU_HTU_ZAN = decHtuZan2Jur '5
                     Else
-                        zxknTurikisakiZaiko.JITU_ZAIKO = decRuiSur '1
-                        zxknTurikisakiZaiko.HTU_ZAN = decHtuZanSur '2
-                        zxknTurikisakiZaiko.JYU_ZAN = decWkJyuZan '3
-                        zxknTurikisakiZaiko.YUKO_ZAIKO = decWkYukoZaiko '4
-                        zxknTurikisakiZaiko.SOU_HTU_ZAN = decHtuZan2 '5
+                        wkZaikoInfo.JITU_ZAIKO = decRuiSur '1
+                        wkZaikoInfo.HTU_ZAN = decHtuZanSur '2
+                        wkZaikoInfo.JYU_ZAN = decWkJyuZan '3
+                        wkZaikoInfo.YUKO_ZAIKO = decWkYukoZaiko '4
+                        wkZaikoInfo.SOU_HTU_ZAN = decHtuZan2 '5
                     End If
-                    zxknTurikisakiZaiko.JIGYOU_CD = dtZaiko.Rows(I)("JIGYOU_CD")
-                    zxknTurikisakiZaiko.JIGYOU_RM = dtZaiko.Rows(I)("JIGYOU_RM")
-                    zxknTurikisakiZaiko.CANSELECT = True
+                    wkZaikoInfo.JIGYOU_CD = dtZaiko.Rows(I)("JIGYOU_CD")
+                    wkZaikoInfo.JIGYOU_RM = dtZaiko.Rows(I)("JIGYOU_RM")
+                    wkZaikoInfo.CANSELECT = True
                     ' typZaikoInfo is a Structure, so Add stores a copy and the same variable can
                     ' be reused for the next row.
-                    m_LstZaikoInfo.Add(zxknTurikisakiZaiko)
+                    m_LstZaikoInfo.Add(wkZaikoInfo)
                 End With
             Next
 
@@ -613,51 +613,51 @@ Partial Public Class FRM_FK13
                                     End Select
                                 End If
 
-                                zxknTurikisakiZaiko.Initialize()
-                                zxknTurikisakiZaiko.SOUKO_CD = CStr(dtMainSpdInfo.Rows(I)("SOUKO_CD")).Trim
+                                wkZaikoInfo.Initialize()
+                                wkZaikoInfo.SOUKO_CD = CStr(dtMainSpdInfo.Rows(I)("SOUKO_CD")).Trim
                                 ' These rows take the warehouse name and office shown in the
                                 ' header, not values from the database.
-                                zxknTurikisakiZaiko.SOUKO_RM = lblSoukoNm.Text
-                                zxknTurikisakiZaiko.SUNPOU_1 = dtMainSpdInfo.Rows(I)("SUNPOU_1")
-                                zxknTurikisakiZaiko.SUNPOU_2 = dtMainSpdInfo.Rows(I)("SUNPOU_2")
-                                zxknTurikisakiZaiko.SUNPOU_3 = dtMainSpdInfo.Rows(I)("SUNPOU_3")
-                                zxknTurikisakiZaiko.SUNPOU_4 = dtMainSpdInfo.Rows(I)("SUNPOU_4")
+                                wkZaikoInfo.SOUKO_RM = lblSoukoNm.Text
+                                wkZaikoInfo.SUNPOU_1 = dtMainSpdInfo.Rows(I)("SUNPOU_1")
+                                wkZaikoInfo.SUNPOU_2 = dtMainSpdInfo.Rows(I)("SUNPOU_2")
+                                wkZaikoInfo.SUNPOU_3 = dtMainSpdInfo.Rows(I)("SUNPOU_3")
+                                wkZaikoInfo.SUNPOU_4 = dtMainSpdInfo.Rows(I)("SUNPOU_4")
                                 If FK13.m_SansyoInfo.Hin_SUR_KANRI_KBN = FKDef.genmSurKanriKbn.KanriJur Then
                                     ' On-hand is purchases minus sales from the screen. Example:
                                     ' SUM_SIR_JUR 10 and SUM_URI_JUR 4 give 6.
-                                    zxknTurikisakiZaiko.JITU_ZAIKO = (CDec(dtMainSpdInfo.Rows(I)("SUM_URI_JUR")) * -1) + CDec(dtMainSpdInfo.Rows(I)("SUM_SIR_JUR"))
-                                    zxknTurikisakiZaiko.HTU_ZAN = CDec(dtMainSpdInfo.Rows(I)("SUM_HTU_JUR")) - CDec(dtMainSpdInfo.Rows(I)("SUM_HTU_SIR_JUR"))
+                                    wkZaikoInfo.JITU_ZAIKO = (CDec(dtMainSpdInfo.Rows(I)("SUM_URI_JUR")) * -1) + CDec(dtMainSpdInfo.Rows(I)("SUM_SIR_JUR"))
+                                    wkZaikoInfo.HTU_ZAN = CDec(dtMainSpdInfo.Rows(I)("SUM_HTU_JUR")) - CDec(dtMainSpdInfo.Rows(I)("SUM_HTU_SIR_JUR"))
                                     ' Outgoing is the open orders, orders entered minus orders
                                     ' already sold, as for database rows. The available figure
                                     ' subtracts them. Example: SUM_JYU_JUR 3
                                     ' and SUM_JYU_URI_JUR 1 give 2.
-                                    zxknTurikisakiZaiko.JYU_ZAN = CDec(dtMainSpdInfo.Rows(I)("SUM_JYU_JUR")) - CDec(dtMainSpdInfo.Rows(I)("SUM_JYU_URI_JUR"))
+                                    wkZaikoInfo.JYU_ZAN = CDec(dtMainSpdInfo.Rows(I)("SUM_JYU_JUR")) - CDec(dtMainSpdInfo.Rows(I)("SUM_JYU_URI_JUR"))
                                     If FK01.gunyYUKOUZAIKO_KBN = FKDef.genmYukoZaikoKbn.Yes Then
                                         ' Example with incoming counted: on-hand 6 + incoming (5 -
                                         ' 2) - outgoing 2 = 7. Without incoming: 6 - 2 = 4.
-                                        zxknTurikisakiZaiko.YUKO_ZAIKO = (CDec(dtMainSpdInfo.Rows(I)("SUM_URI_JUR")) * -1) + CDec(dtMainSpdInfo.Rows(I)("SUM_SIR_JUR")) + (CDec(dtMainSpdInfo.Rows(I)("SUM_HTU_JUR")) - CDec(dtMainSpdInfo.Rows(I)("SUM_HTU_SIR_JUR"))) + ((CDec(dtMainSpdInfo.Rows(I)("SUM_JYU_JUR")) * -1) - (CDec(dtMainSpdInfo.Rows(I)("SUM_JYU_URI_JUR")) * -1))
+                                        wkZaikoInfo.YUKO_ZAIKO = (CDec(dtMainSpdInfo.Rows(I)("SUM_URI_JUR")) * -1) + CDec(dtMainSpdInfo.Rows(I)("SUM_SIR_JUR")) + (CDec(dtMainSpdInfo.Rows(I)("SUM_HTU_JUR")) - CDec(dtMainSpdInfo.Rows(I)("SUM_HTU_SIR_JUR"))) + ((CDec(dtMainSpdInfo.Rows(I)("SUM_JYU_JUR")) * -1) - (CDec(dtMainSpdInfo.Rows(I)("SUM_JYU_URI_JUR")) * -1))
                                     Else
-                                        zxknTurikisakiZaiko.YUKO_ZAIKO = (CDec(dtMainSpdInfo.Rows(I)("SUM_URI_JUR")) * -1) + CDec(dtMainSpdInfo.Rows(I)("SUM_SIR_JUR")) + ((CDec(dtMainSpdInfo.Rows(I)("SUM_JYU_JUR")) * -1) - (CDec(dtMainSpdInfo.Rows(I)("SUM_JYU_URI_JUR")) * -1))
+                                        wkZaikoInfo.YUKO_ZAIKO = (CDec(dtMainSpdInfo.Rows(I)("SUM_URI_JUR")) * -1) + CDec(dtMainSpdInfo.Rows(I)("SUM_SIR_JUR")) + ((CDec(dtMainSpdInfo.Rows(I)("SUM_JYU_JUR")) * -1) - (CDec(dtMainSpdInfo.Rows(I)("SUM_JYU_URI_JUR")) * -1))
                                     End If
                                     ' Total open purchase orders are the total ordered less what
                                     ' has already been purchased against them.
-                                    zxknTurikisakiZaiko.SOU_HTU_ZAN = CDec(dtMainSpdInfo.Rows(I)("SUM_SOU_HTU_JUR")) - CDec(dtMainSpdInfo.Rows(I)("SUM_HTU_SIR_JUR"))
+                                    wkZaikoInfo.SOU_HTU_ZAN = CDec(dtMainSpdInfo.Rows(I)("SUM_SOU_HTU_JUR")) - CDec(dtMainSpdInfo.Rows(I)("SUM_HTU_SIR_JUR"))
                                 Else
-                                    zxknTurikisakiZaiko.JITU_ZAIKO = (CDec(dtMainSpdInfo.Rows(I)("SUM_URI_INSU")) * -1) + CDec(dtMainSpdInfo.Rows(I)("SUM_SIR_INSU"))
-                                    zxknTurikisakiZaiko.HTU_ZAN = CDec(dtMainSpdInfo.Rows(I)("SUM_HTU_INSU")) - CDec(dtMainSpdInfo.Rows(I)("SUM_HTU_SIR_INSU"))
-                                    zxknTurikisakiZaiko.JYU_ZAN = CDec(dtMainSpdInfo.Rows(I)("SUM_JYU_INSU")) - CDec(dtMainSpdInfo.Rows(I)("SUM_JYU_URI_INSU"))
+                                    wkZaikoInfo.JITU_ZAIKO = (CDec(dtMainSpdInfo.Rows(I)("SUM_URI_INSU")) * -1) + CDec(dtMainSpdInfo.Rows(I)("SUM_SIR_INSU"))
+                                    wkZaikoInfo.HTU_ZAN = CDec(dtMainSpdInfo.Rows(I)("SUM_HTU_INSU")) - CDec(dtMainSpdInfo.Rows(I)("SUM_HTU_SIR_INSU"))
+                                    wkZaikoInfo.JYU_ZAN = CDec(dtMainSpdInfo.Rows(I)("SUM_JYU_INSU")) - CDec(dtMainSpdInfo.Rows(I)("SUM_JYU_URI_INSU"))
                                     If FK01.gunyYUKOUZAIKO_KBN = FKDef.genmYukoZaikoKbn.Yes Then
-                                        zxknTurikisakiZaiko.YUKO_ZAIKO = (CDec(dtMainSpdInfo.Rows(I)("SUM_URI_INSU")) * -1) + CDec(dtMainSpdInfo.Rows(I)("SUM_SIR_INSU")) + (CDec(dtMainSpdInfo.Rows(I)("SUM_HTU_INSU")) - CDec(dtMainSpdInfo.Rows(I)("SUM_HTU_SIR_INSU"))) + ((CDec(dtMainSpdInfo.Rows(I)("SUM_JYU_INSU")) * -1) - (CDec(dtMainSpdInfo.Rows(I)("SUM_JYU_URI_INSU")) * -1))
+                                        wkZaikoInfo.YUKO_ZAIKO = (CDec(dtMainSpdInfo.Rows(I)("SUM_URI_INSU")) * -1) + CDec(dtMainSpdInfo.Rows(I)("SUM_SIR_INSU")) + (CDec(dtMainSpdInfo.Rows(I)("SUM_HTU_INSU")) - CDec(dtMainSpdInfo.Rows(I)("SUM_HTU_SIR_INSU"))) + ((CDec(dtMainSpdInfo.Rows(I)("SUM_JYU_INSU")) * -1) - (CDec(dtMainSpdInfo.Rows(I)("SUM_JYU_URI_INSU")) * -1))
                                     Else
-                                        zxknTurikisakiZaiko.YUKO_ZAIKO = (CDec(dtMainSpdInfo.Rows(I)("SUM_URI_INSU")) * -1) + CDec(dtMainSpdInfo.Rows(I)("SUM_SIR_INSU")) + ((CDec(dtMainSpdInfo.Rows(I)("SUM_JYU_INSU")) * -1) - (CDec(dtMainSpdInfo.Rows(I)("SUM_JYU_URI_INSU")) * -1))
+                                        wkZaikoInfo.YUKO_ZAIKO = (CDec(dtMainSpdInfo.Rows(I)("SUM_URI_INSU")) * -1) + CDec(dtMainSpdInfo.Rows(I)("SUM_SIR_INSU")) + ((CDec(dtMainSpdInfo.Rows(I)("SUM_JYU_INSU")) * -1) - (CDec(dtMainSpdInfo.Rows(I)("SUM_JYU_URI_INSU")) * -1))
                                     End If
-                                    zxknTurikisakiZaiko.SOU_HTU_ZAN = CDec(dtMainSpdInfo.Rows(I)("SUM_SOU_HTU_INSU")) - CDec(dtMainSpdInfo.Rows(I)("SUM_HTU_SIR_INSU"))
+                                    wkZaikoInfo.SOU_HTU_ZAN = CDec(dtMainSpdInfo.Rows(I)("SUM_SOU_HTU_INSU")) - CDec(dtMainSpdInfo.Rows(I)("SUM_HTU_SIR_INSU"))
                                 End If
 
-                                zxknTurikisakiZaiko.JIGYOU_CD = txtJigyoCd.Text
-                                zxknTurikisakiZaiko.JIGYOU_RM = lblJigyouRm.Text
-                                zxknTurikisakiZaiko.CANSELECT = True
-                                m_LstZaikoInfo.Add(zxknTurikisakiZaiko)
+                                wkZaikoInfo.JIGYOU_CD = txtJigyoCd.Text
+                                wkZaikoInfo.JIGYOU_RM = lblJigyouRm.Text
+                                wkZaikoInfo.CANSELECT = True
+                                m_LstZaikoInfo.Add(wkZaikoInfo)
 
                             End If
                         End If
