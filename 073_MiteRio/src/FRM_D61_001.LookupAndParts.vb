@@ -127,7 +127,7 @@ Partial Public Class FRM_D61_001
         ' added before the stop stay in the list.
         Dim lngRtn As Integer = -255                                    '-- 関数戻り値
         Dim udtERR As Com01Def.Com01Err                                 '-- アクセス結果
-        Dim icnuSQLCmd As New System.Text.StringBuilder()               '-- SQLコマンド
+        Dim strSQL As New System.Text.StringBuilder()               '-- SQLコマンド
         Dim laovResults As DataSet = Nothing                            '-- 取得結果
         Dim udtPrdBd As CLS_D61_Prd.gtypPrdBd = Nothing                 '-- 構成表部ロード用
         Dim i As Integer                                                '-- カウンタ
@@ -137,60 +137,60 @@ Partial Public Class FRM_D61_001
         Try
             PO_BdLst.Clear()                                            '-- クリア
             PO_ErrMsg = ""                                              '-- エラーメッセージクリア
-            icnuSQLCmd.Length = 0                                       '-- SQL初期化
+            strSQL.Length = 0                                       '-- SQL初期化
 
-            icnuSQLCmd.AppendLine("SELECT ")
-            icnuSQLCmd.AppendLine(" M66B.HIN_CD AS M66B_HIN_CD, ")
-            icnuSQLCmd.AppendLine(" M66B.SUNPOU_1 AS M66B_SUNPOU_1, ")
-            icnuSQLCmd.AppendLine(" M66B.SUNPOU_2 AS M66B_SUNPOU_2, ")
-            icnuSQLCmd.AppendLine(" M66B.SUNPOU_3 AS M66B_SUNPOU_3, ")
-            icnuSQLCmd.AppendLine(" M66B.SUNPOU_4 AS M66B_SUNPOU_4, ")
-            icnuSQLCmd.AppendLine(" M66B.INSU AS M66B_INSU, ")
-            icnuSQLCmd.AppendLine(" M52.*, ")
-            icnuSQLCmd.AppendLine(" ISNULL(M62.HIN_SYU_RM, '') AS HIN_SYU_RM, ")
-            icnuSQLCmd.AppendLine(" ISNULL(M62.HIN_SYU_BNR, '') AS HIN_SYU_BNR, ")
+            strSQL.AppendLine("SELECT ")
+            strSQL.AppendLine(" M66B.HIN_CD AS M66B_HIN_CD, ")
+            strSQL.AppendLine(" M66B.SUNPOU_1 AS M66B_SUNPOU_1, ")
+            strSQL.AppendLine(" M66B.SUNPOU_2 AS M66B_SUNPOU_2, ")
+            strSQL.AppendLine(" M66B.SUNPOU_3 AS M66B_SUNPOU_3, ")
+            strSQL.AppendLine(" M66B.SUNPOU_4 AS M66B_SUNPOU_4, ")
+            strSQL.AppendLine(" M66B.INSU AS M66B_INSU, ")
+            strSQL.AppendLine(" M52.*, ")
+            strSQL.AppendLine(" ISNULL(M62.HIN_SYU_RM, '') AS HIN_SYU_RM, ")
+            strSQL.AppendLine(" ISNULL(M62.HIN_SYU_BNR, '') AS HIN_SYU_BNR, ")
             ' A missing M11 or M67 row gives 0 here. The dimension-based unit weight is then
             ' calculated with a density or basis weight of 0.
-            icnuSQLCmd.AppendLine(" ISNULL(M11.HIJYU, 0) AS HIJYU, ")
-            icnuSQLCmd.AppendLine(" ISNULL(M67.METUKE, 0) AS METUKE, ")
+            strSQL.AppendLine(" ISNULL(M11.HIJYU, 0) AS HIJYU, ")
+            strSQL.AppendLine(" ISNULL(M67.METUKE, 0) AS METUKE, ")
             ' When there is no M12 row, the flag becomes NotNeed. That value falls to the Case
             ' Else branch below, so the unit weight is calculated from the dimensions.
-            icnuSQLCmd.AppendLine(" ISNULL(M12.JUR_KEI_FL, " & CStr(FKDef.genmJurKeiFl.NotNeed) & ") AS JUR_KEI_FL, ")
-            icnuSQLCmd.AppendLine(" ISNULL(M42.SIRSK_RM, '') AS SIRSK_RM ")
-            icnuSQLCmd.AppendLine("FROM ")
-            icnuSQLCmd.AppendLine(" M66_KOUSEI_BD AS M66B ")
-            icnuSQLCmd.AppendLine(" INNER JOIN M52_HIN AS M52 ON ")
-            icnuSQLCmd.AppendLine("  M66B.HIN_CD = M52.HIN_CD AND  ")
-            icnuSQLCmd.AppendLine("  M66B.KAISYA_CD = M52.KAISYA_CD ")
-            icnuSQLCmd.AppendLine(" LEFT JOIN M11_KOUSYU AS M11 ON ")
-            icnuSQLCmd.AppendLine("  M11.KOUSYU_CD = M52.KOUSYU_CD AND ")
-            icnuSQLCmd.AppendLine("  M11.KAISYA_CD = M52.KAISYA_CD  ")
-            icnuSQLCmd.AppendLine(" LEFT JOIN M67_HYOMEN AS M67 ON ")
-            icnuSQLCmd.AppendLine("  M67.HYOMEN_CD = M52.HYOMEN_CD AND ")
-            icnuSQLCmd.AppendLine("  M67.KAISYA_CD = M52.KAISYA_CD  ")
-            icnuSQLCmd.AppendLine(" LEFT JOIN M12_KEIJOU AS M12 ON ")
-            icnuSQLCmd.AppendLine("  M12.KEIJOU_CD = M52.KEIJOU_CD AND ")
-            icnuSQLCmd.AppendLine("  M12.KAISYA_CD = M52.KAISYA_CD  ")
-            icnuSQLCmd.AppendLine(" LEFT JOIN M62_HIN_SYU AS M62 ON ")
-            icnuSQLCmd.AppendLine("  M52.HIN_SYU_CD_PRD = M62.HIN_SYU_CD AND ")
-            icnuSQLCmd.AppendLine("  M52.KAISYA_CD = M62.KAISYA_CD ")
-            icnuSQLCmd.AppendLine(" LEFT JOIN M42_SIRSK AS M42 ON ")
-            icnuSQLCmd.AppendLine("  M52.SIRSK_CD = M42.SIRSK_CD AND ")
-            icnuSQLCmd.AppendLine("  M52.KAISYA_CD = M42.KAISYA_CD ")
-            icnuSQLCmd.AppendLine("WHERE ")
+            strSQL.AppendLine(" ISNULL(M12.JUR_KEI_FL, " & CStr(FKDef.genmJurKeiFl.NotNeed) & ") AS JUR_KEI_FL, ")
+            strSQL.AppendLine(" ISNULL(M42.SIRSK_RM, '') AS SIRSK_RM ")
+            strSQL.AppendLine("FROM ")
+            strSQL.AppendLine(" M66_KOUSEI_BD AS M66B ")
+            strSQL.AppendLine(" INNER JOIN M52_HIN AS M52 ON ")
+            strSQL.AppendLine("  M66B.HIN_CD = M52.HIN_CD AND  ")
+            strSQL.AppendLine("  M66B.KAISYA_CD = M52.KAISYA_CD ")
+            strSQL.AppendLine(" LEFT JOIN M11_KOUSYU AS M11 ON ")
+            strSQL.AppendLine("  M11.KOUSYU_CD = M52.KOUSYU_CD AND ")
+            strSQL.AppendLine("  M11.KAISYA_CD = M52.KAISYA_CD  ")
+            strSQL.AppendLine(" LEFT JOIN M67_HYOMEN AS M67 ON ")
+            strSQL.AppendLine("  M67.HYOMEN_CD = M52.HYOMEN_CD AND ")
+            strSQL.AppendLine("  M67.KAISYA_CD = M52.KAISYA_CD  ")
+            strSQL.AppendLine(" LEFT JOIN M12_KEIJOU AS M12 ON ")
+            strSQL.AppendLine("  M12.KEIJOU_CD = M52.KEIJOU_CD AND ")
+            strSQL.AppendLine("  M12.KAISYA_CD = M52.KAISYA_CD  ")
+            strSQL.AppendLine(" LEFT JOIN M62_HIN_SYU AS M62 ON ")
+            strSQL.AppendLine("  M52.HIN_SYU_CD_PRD = M62.HIN_SYU_CD AND ")
+            strSQL.AppendLine("  M52.KAISYA_CD = M62.KAISYA_CD ")
+            strSQL.AppendLine(" LEFT JOIN M42_SIRSK AS M42 ON ")
+            strSQL.AppendLine("  M52.SIRSK_CD = M42.SIRSK_CD AND ")
+            strSQL.AppendLine("  M52.KAISYA_CD = M42.KAISYA_CD ")
+            strSQL.AppendLine("WHERE ")
             ' Single quotes are doubled so that a code containing a quote stays inside the SQL
             ' string literal.
-            icnuSQLCmd.AppendLine(" M66B.KANSEIHIN_CD = '" & Replace(PI_KanseihinCd, "'", "''") & "' AND ")
-            icnuSQLCmd.AppendLine(" M66B.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' ")
-            icnuSQLCmd.AppendLine("ORDER BY ")
+            strSQL.AppendLine(" M66B.KANSEIHIN_CD = '" & Replace(PI_KanseihinCd, "'", "''") & "' AND ")
+            strSQL.AppendLine(" M66B.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' ")
+            strSQL.AppendLine("ORDER BY ")
             ' This order fixes both the line numbering and the order of PO_BdLst.
-            icnuSQLCmd.AppendLine(" M66B.LINE_NO ")
+            strSQL.AppendLine(" M66B.LINE_NO ")
 
             '---------------------------------------------
             ' Select実行
             '---------------------------------------------
             laovResults = New DataSet
-            udtERR = gcnnMain.ExecuteAdapter(icnuSQLCmd.ToString, laovResults, "")
+            udtERR = gcnnMain.ExecuteAdapter(strSQL.ToString, laovResults, "")
 
             If udtERR <> Com01Def.Com01Err.Ok Then
                 ' An Inv result is reported as 15 with no message. Every other non-normal result
