@@ -128,7 +128,7 @@ Partial Public Class FRM_D61_001
         Dim lngRtn As Integer = -255                                    '-- 関数戻り値
         Dim udtERR As Com01Def.Com01Err                                 '-- アクセス結果
         Dim strSQL As New System.Text.StringBuilder()               '-- SQLコマンド
-        Dim laovResults As DataSet = Nothing                            '-- 取得結果
+        Dim ds As DataSet = Nothing                            '-- 取得結果
         Dim udtPrdBd As CLS_D61_Prd.gtypPrdBd = Nothing                 '-- 構成表部ロード用
         Dim i As Integer                                                '-- カウンタ
         Dim idxDt As Integer                                            '-- index
@@ -189,8 +189,8 @@ Partial Public Class FRM_D61_001
             '---------------------------------------------
             ' Select実行
             '---------------------------------------------
-            laovResults = New DataSet
-            udtERR = gcnnMain.ExecuteAdapter(strSQL.ToString, laovResults, "")
+            ds = New DataSet
+            udtERR = gcnnMain.ExecuteAdapter(strSQL.ToString, ds, "")
 
             If udtERR <> Com01Def.Com01Err.Ok Then
                 ' An Inv result is reported as 15 with no message. Every other non-normal result
@@ -208,10 +208,10 @@ Partial Public Class FRM_D61_001
             ' データ取込
             '---------------------------------------------
             '-- 構成品（品目）
-            For i = 0 To laovResults.Tables(0).Rows.Count - 1
+            For i = 0 To ds.Tables(0).Rows.Count - 1
                 ' When the query succeeds with no rows, the loop does nothing and the method
                 ' returns 0 with an empty list.
-                With laovResults.Tables(0).Rows(i)
+                With ds.Tables(0).Rows(i)
 
                     lngMeiCnt += 1
 
@@ -517,7 +517,7 @@ Partial Public Class FRM_D61_001
                     ' The line is added only after all clearing above, so the list holds the final
                     ' values.
                     PO_BdLst.Add(udtPrdBd)
-                End With  '' laovResults.Tables(0).Rows(i)
+                End With  '' ds.Tables(0).Rows(i)
             Next
 
             '-- 合計値更新
@@ -534,7 +534,7 @@ Partial Public Class FRM_D61_001
             ' Cleanup errors are swallowed so they cannot replace the return value or the error
             ' message already set.
             Try
-                If Not laovResults Is Nothing Then laovResults.Dispose() : laovResults = Nothing
+                If Not ds Is Nothing Then ds.Dispose() : ds = Nothing
             Catch ex As Exception
             End Try
         End Try
