@@ -48,7 +48,7 @@ Partial Public Class CLS_D65_Mac
 
         Dim MacdDs As DataSet = Nothing
         Dim zaiDs As DataSet = Nothing
-        Dim lorRerayDs As DataSet = Nothing
+        Dim lotRelayDs As DataSet = Nothing
 
         Dim MacdStr As gtypMacBd
         MacdStr = Nothing
@@ -111,11 +111,11 @@ Partial Public Class CLS_D65_Mac
 
             'Ｌ・転記数の取得
             strsql = MakeSqlRead_LorRelayCnt(PI_DataNo)
-            lorRerayDs = New DataSet()
-            sysErrMsg = _sqlExecutor.ExecuteAdapter(strsql, lorRerayDs, "")
+            lotRelayDs = New DataSet()
+            sysErrMsg = _sqlExecutor.ExecuteAdapter(strsql, lotRelayDs, "")
             Select Case sysErrMsg
                 Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv '正常終了、データなし
-                    With lorRerayDs.Tables(0)
+                    With lotRelayDs.Tables(0)
                         For PO_inti As Integer = 0 To PO_Struct.DetailLines.Count - 1
                             MacdStr = PO_Struct.DetailLines(PO_inti)
 
@@ -161,9 +161,9 @@ Partial Public Class CLS_D65_Mac
             End Try
 
             Try
-                If lorRerayDs IsNot Nothing Then
-                    lorRerayDs.Dispose()
-                    lorRerayDs = Nothing
+                If lotRelayDs IsNot Nothing Then
+                    lotRelayDs.Dispose()
+                    lotRelayDs = Nothing
                 End If
             Catch ex As Exception
             End Try
