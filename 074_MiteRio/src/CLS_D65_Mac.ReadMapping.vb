@@ -21,7 +21,7 @@ Partial Public Class CLS_D65_Mac
     ''' <remarks>
     ''' ★2013.08.05　追加
     ''' </remarks>
-    Private Function MakeSqlRead_LorRelayCnt(ByVal PI_DataNo As Integer) As String
+    Private Function MakeSqlRead_LotRelayCnt(ByVal PI_DataNo As Integer) As String
         Dim strSQL As New Text.StringBuilder
         ' Single quotes are doubled because the company code is pasted between quotes throughout
         ' the statement. PI_DataNo needs no escaping, since an Integer concatenates as digits

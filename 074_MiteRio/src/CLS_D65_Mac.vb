@@ -110,7 +110,7 @@ Partial Public Class CLS_D65_Mac
             End Select
 
             'Ｌ・転記数の取得
-            strsql = MakeSqlRead_LorRelayCnt(PI_DataNo)
+            strsql = MakeSqlRead_LotRelayCnt(PI_DataNo)
             lotRelayDs = New DataSet()
             sysErrMsg = _sqlExecutor.ExecuteAdapter(strsql, lotRelayDs, "")
             Select Case sysErrMsg
