@@ -116,18 +116,18 @@ Partial Public Class CLS_D65_Mac
             Select Case sysErrMsg
                 Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv '正常終了、データなし
                     With lotRelayDs.Tables(0)
-                        For PO_inti As Integer = 0 To PO_Struct.DetailLines.Count - 1
-                            MacdStr = PO_Struct.DetailLines(PO_inti)
+                        For Bd_inti As Integer = 0 To PO_Struct.DetailLines.Count - 1
+                            MacdStr = PO_Struct.DetailLines(Bd_inti)
 
-                            For Lor_inti As Integer = 0 To .Rows.Count - 1
-                                If MacdStr.MEI_SEQ = CInt(.Rows(Lor_inti)("MEI_SEQ")) Then
-                                    MacdStr.LotUriCnt = CInt(.Rows(Lor_inti)("LotUriCnt"))
-                                    MacdStr.LotNskCnt = CInt(.Rows(Lor_inti)("LotNskCnt"))
-                                    MacdStr.LotCutCnt = CInt(.Rows(Lor_inti)("LotCutCnt"))
-                                    MacdStr.LotPrdCnt = CInt(.Rows(Lor_inti)("LotPrdCnt"))
-                                    MacdStr.LotMacCnt = CInt(.Rows(Lor_inti)("LotMacCnt"))
+                            For Lot_inti As Integer = 0 To .Rows.Count - 1
+                                If MacdStr.MEI_SEQ = CInt(.Rows(Lot_inti)("MEI_SEQ")) Then
+                                    MacdStr.LotUriCnt = CInt(.Rows(Lot_inti)("LotUriCnt"))
+                                    MacdStr.LotNskCnt = CInt(.Rows(Lot_inti)("LotNskCnt"))
+                                    MacdStr.LotCutCnt = CInt(.Rows(Lot_inti)("LotCutCnt"))
+                                    MacdStr.LotPrdCnt = CInt(.Rows(Lot_inti)("LotPrdCnt"))
+                                    MacdStr.LotMacCnt = CInt(.Rows(Lot_inti)("LotMacCnt"))
 
-                                    PO_Struct.DetailLines(PO_inti) = MacdStr
+                                    PO_Struct.DetailLines(Bd_inti) = MacdStr
                                 End If
                             Next
                         Next
