@@ -211,11 +211,11 @@ Module MDL_F01_Sirsk
 
 
                 'データ行チェック
-                Dim masua As CLS_M42_Sirsk.gtypSirsk
+                Dim struSirsk As CLS_M42_Sirsk.gtypSirsk
                 ' A fresh structure for each line keeps fields from the previous line from
                 ' carrying over. CheckDataLine may still replace it with a stored record.
-                masua = New CLS_M42_Sirsk.gtypSirsk
-                wrkRtn = CheckDataLine(lineNo, line(lineNo), masua, PO_ErrMsg)
+                struSirsk = New CLS_M42_Sirsk.gtypSirsk
+                wrkRtn = CheckDataLine(lineNo, line(lineNo), struSirsk, PO_ErrMsg)
                 If wrkRtn <> Com01Def.C_OK Then
                     ' -100 comes back when the user answers No to a duplicate-code dialog. The
                     ' message is then empty and gets no line prefix. The loop still exits, so the
@@ -228,7 +228,7 @@ Module MDL_F01_Sirsk
                 End If
 
                 '登録前チェック
-                Dim errLst = m_clsSirsk.FncErrCheck(masua, PO_ErrMsg)
+                Dim errLst = m_clsSirsk.FncErrCheck(struSirsk, PO_ErrMsg)
                 ' FncErrCheck runs on the fully built record, after the column checks. All of its
                 ' findings are listed together, one bullet each.
                 If 0 <> errLst.Count Then
@@ -240,7 +240,7 @@ Module MDL_F01_Sirsk
                 End If
 
                 'データ更新
-                wrkRtn = Kousin(masua, PO_ErrMsg)
+                wrkRtn = Kousin(struSirsk, PO_ErrMsg)
                 If wrkRtn <> Com01Def.C_OK Then
                     PO_ErrMsg = CStr(lineNo + 1) & "行目" & vbCrLf & PO_ErrMsg
                     Exit Try
