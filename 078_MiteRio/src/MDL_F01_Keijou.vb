@@ -36,7 +36,7 @@ Module MDL_F01_Keijou
 		'********************************************************************************
 		Const Fn_NAME As String = "Public Function Import_Keijou"
 
-		Dim efn As Integer = Com01Def.C_ERR
+		Dim intRtn As Integer = Com01Def.C_ERR
 
 		Dim sqlTransKeijou As Boolean = False
 
@@ -127,7 +127,7 @@ Module MDL_F01_Keijou
                     GoTo Exit_Function
                 End If
 
-                ' Cancel is checked after each row. A cancel leaves efn as an error, so the rows
+                ' Cancel is checked after each row. A cancel leaves intRtn as an error, so the rows
                 ' already written are rolled back.
                 m_frmSyori.CountUp(3)
                 Application.DoEvents()
@@ -142,7 +142,7 @@ Module MDL_F01_Keijou
             sqlTransKeijou = False
 
 
-            efn = Com01Def.C_OK
+            intRtn = Com01Def.C_OK
 
 ' The label sits inside the Try, so each GoTo still passes through Finally and its rollback check.
 Exit_Function:
@@ -157,14 +157,14 @@ Exit_Function:
             ' Rollback runs for every failed exit (a GoTo, an exception or a cancel) but never
             ' after Commit, because sqlTransKeijou is cleared there; one bad row therefore undoes
             ' every row already written in this import.
-            If efn <> Com01Def.C_OK And sqlTransKeijou = True Then
+            If intRtn <> Com01Def.C_OK And sqlTransKeijou = True Then
                 gcnnMain.RollBack()
                 sqlTransKeijou = False
             End If
 
         End Try
 
-        Return efn
+        Return intRtn
 
     End Function
 
@@ -219,7 +219,7 @@ Exit_Function:
 		Const Fn_NAME As String = "Private Function CheckDataLine"
 
 		Dim rtn As Integer
-		Dim efn As Integer = Com01Def.C_ERR
+		Dim intRtn As Integer = Com01Def.C_ERR
 
         Dim strColumnName As String
 		' The width check always uses Shift_JIS, whatever encoding the file was read with.
@@ -412,7 +412,7 @@ Exit_Function:
             End If
 
 
-			efn = Com01Def.C_OK
+			intRtn = Com01Def.C_OK
 
 Exit_Function:
 
@@ -421,7 +421,7 @@ Exit_Function:
 			PO_ErrMsg = ex.Message & ControlChars.NewLine & ControlChars.NewLine & st.GetMethod.ReflectedType.ToString & ControlChars.NewLine & st.GetMethod.Name
 		End Try
 
-		Return efn
+		Return intRtn
 
 	End Function
 
@@ -433,7 +433,7 @@ Exit_Function:
 		'********************************************************************************
 		Const Fn_NAME As String = "Private Function Kousin"
 
-		Dim efn As Integer = Com01Def.C_ERR
+		Dim intRtn As Integer = Com01Def.C_ERR
 
 		Try
 			PO_ErrMsg = ""
@@ -452,7 +452,7 @@ Exit_Function:
 			End If
 
 
-			efn = Com01Def.C_OK
+			intRtn = Com01Def.C_OK
 
 Exit_Function:
 
@@ -461,7 +461,7 @@ Exit_Function:
 			PO_ErrMsg = ex.Message & ControlChars.NewLine & ControlChars.NewLine & st.GetMethod.ReflectedType.ToString & ControlChars.NewLine & st.GetMethod.Name
 		End Try
 
-		Return efn
+		Return intRtn
 
 	End Function
 
@@ -473,7 +473,7 @@ Exit_Function:
 		'********************************************************************************
 		Const Fn_NAME As String = "Public Function SetListKeijouItem"
 
-		Dim efn As Integer = Com01Def.C_ERR
+		Dim intRtn As Integer = Com01Def.C_ERR
 
 		Try
 			PO_ErrMsg = ""
@@ -514,7 +514,7 @@ Exit_Function:
 			Next
 
 
-			efn = Com01Def.C_OK
+			intRtn = Com01Def.C_OK
 
 Exit_Function:
 
@@ -523,7 +523,7 @@ Exit_Function:
 			PO_ErrMsg = ex.Message & ControlChars.NewLine & ControlChars.NewLine & st.GetMethod.ReflectedType.ToString & ControlChars.NewLine & st.GetMethod.Name
 		End Try
 
-		Return efn
+		Return intRtn
 
 	End Function
 
