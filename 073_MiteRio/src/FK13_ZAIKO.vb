@@ -265,7 +265,7 @@ GetErr:
                                 , Optional ByVal PI_SunpouEqual As Boolean = False) As Integer
 
         Dim SQL As New StringBuilder
-        Dim wOraDB As Com01Def.Com01Err
+        Dim ComErrCd As Com01Def.Com01Err
         Dim RtnCd As Integer = -255
         Dim ds As New DataSet
 
@@ -989,11 +989,11 @@ GetErr:
             ' first among equal dimensions.
             SQL.AppendLine("Z.SUNPOU_1, Z.SUNPOU_2, Z.SUNPOU_3, Z.SUNPOU_4, Z.SOUKO_CD")
 
-            wOraDB = gcnnMain.ExecuteAdapter(SQL.ToString(), ds, "")
+            ComErrCd = gcnnMain.ExecuteAdapter(SQL.ToString(), ds, "")
 
             ' PO_ds is set only on Ok. On 15 or on any failure the caller's DataSet is left as it
             ' was, and only failures set PO_ErrMsg.
-            Select Case wOraDB
+            Select Case ComErrCd
                 Case Com01Def.Com01Err.Ok
                     PO_ds = ds
 
@@ -1085,7 +1085,7 @@ GetErr:
                                          ByRef PO_ErrMsg As String) As Integer
 
         Dim SQL As New StringBuilder
-        Dim wOraDB As Com01Def.Com01Err
+        Dim ComErrCd As Com01Def.Com01Err
         Dim RtnCd As Integer = -255
         Dim ds As New DataSet
 
@@ -1114,9 +1114,9 @@ GetErr:
             ' The company condition has no trailing AND, so it must remain the last condition.
             SQL.AppendLine("KAISYA_CD = '" & gstrKaiCd & "'　")
 
-            wOraDB = gcnnMain.ExecuteAdapter(SQL.ToString(), ds, "")
+            ComErrCd = gcnnMain.ExecuteAdapter(SQL.ToString(), ds, "")
 
-            Select Case wOraDB
+            Select Case ComErrCd
                 Case Com01Def.Com01Err.Ok
                     ' Rows(0) needs at least one row. An empty table or a DBNull value throws, and
                     ' the method returns -255 with the exception message.
