@@ -194,7 +194,7 @@ Partial Public Class DeliveryDocumentForm
                     radKeijoAll.Checked = True
 
                     'チェックボックス待避
-                    Dim kepChkPreviw As Boolean = chkPreview.Checked
+                    Dim keepChkPreview As Boolean = chkPreview.Checked
 
                     'チェックボックス設定
                     If m_Joken.SokudenPreviewOn = True Then
@@ -248,7 +248,7 @@ Partial Public Class DeliveryDocumentForm
                     End If
 
                     'チェックボックス戻し
-                    chkPreview.Checked = kepChkPreviw
+                    chkPreview.Checked = keepChkPreview
 
                     'プロ画面を閉じる
                     Me.Close()
