@@ -449,15 +449,15 @@ ExitSub:
                 End If
 
                 '' プログラムの起動
-                Dim prcUriAst As System.Diagnostics.Process
-                prcUriAst = Process.Start(m_exePath_UriInp, strParams)
+                Dim prcInp As System.Diagnostics.Process
+                prcInp = Process.Start(m_exePath_UriInp, strParams)
                 ' The new text goes first, so any earlier text in strErrMsg stays below it.
-                If prcUriAst Is Nothing = True Then
+                If prcInp Is Nothing = True Then
                     strErrMsg = "プログラムの起動に失敗しました。" & vbNewLine & strErrMsg
                     '起動失敗時
                     Exit Sub
                 End If
-                prcUriAst.Dispose()
+                prcInp.Dispose()
 
                 '起動データを読込む(取得できるまでループ)
                 Dim iCount As Integer = 0
@@ -523,14 +523,14 @@ ExitSub:
                 End If
 
                 '' プログラムの起動
-                Dim prcUriAst As System.Diagnostics.Process
-                prcUriAst = Process.Start(m_exePath_SirInp, strParams)
-                If prcUriAst Is Nothing = True Then
+                Dim prcInp As System.Diagnostics.Process
+                prcInp = Process.Start(m_exePath_SirInp, strParams)
+                If prcInp Is Nothing = True Then
                     strErrMsg = "プログラムの起動に失敗しました。" & vbNewLine & strErrMsg
                     '起動失敗時
                     Exit Sub
                 End If
-                prcUriAst.Dispose()
+                prcInp.Dispose()
 
                 '起動データを読込む(取得できるまでループ)
                 Dim iCount As Integer = 0
@@ -592,14 +592,14 @@ ExitSub:
                 End If
 
                 '' プログラムの起動
-                Dim prcUriAst As System.Diagnostics.Process
-                prcUriAst = Process.Start(m_exePath_NskInp, strParams)
-                If prcUriAst Is Nothing = True Then
+                Dim prcInp As System.Diagnostics.Process
+                prcInp = Process.Start(m_exePath_NskInp, strParams)
+                If prcInp Is Nothing = True Then
                     strErrMsg = "プログラムの起動に失敗しました。" & vbNewLine & strErrMsg
                     '起動失敗時
                     Exit Sub
                 End If
-                prcUriAst.Dispose()
+                prcInp.Dispose()
 
                 '起動データを読込む(取得できるまでループ)
                 Dim iCount As Integer = 0
@@ -660,14 +660,14 @@ ExitSub:
                 End If
 
                 '' プログラムの起動
-                Dim prcUriAst As System.Diagnostics.Process
-                prcUriAst = Process.Start(m_exePath_CutInp, strParams)
-                If prcUriAst Is Nothing = True Then
+                Dim prcInp As System.Diagnostics.Process
+                prcInp = Process.Start(m_exePath_CutInp, strParams)
+                If prcInp Is Nothing = True Then
                     strErrMsg = "プログラムの起動に失敗しました。" & vbNewLine & strErrMsg
                     '起動失敗時
                     Exit Sub
                 End If
-                prcUriAst.Dispose()
+                prcInp.Dispose()
 
                 '起動データを読込む(取得できるまでループ)
                 Dim iCount As Integer = 0
@@ -728,14 +728,14 @@ ExitSub:
                 End If
 
                 '' プログラムの起動
-                Dim prcUriAst As System.Diagnostics.Process
-                prcUriAst = Process.Start(m_exePath_PrdInp, strParams)
-                If prcUriAst Is Nothing = True Then
+                Dim prcInp As System.Diagnostics.Process
+                prcInp = Process.Start(m_exePath_PrdInp, strParams)
+                If prcInp Is Nothing = True Then
                     strErrMsg = "プログラムの起動に失敗しました。" & vbNewLine & strErrMsg
                     '起動失敗時
                     Exit Sub
                 End If
-                prcUriAst.Dispose()
+                prcInp.Dispose()
 
                 '起動データを読込む(取得できるまでループ)
                 Dim iCount As Integer = 0
@@ -798,14 +798,14 @@ ExitSub:
                 End If
 
                 '' プログラムの起動
-                Dim prcUriAst As System.Diagnostics.Process
-                prcUriAst = Process.Start(m_exePath_MacInp, strParams)
-                If prcUriAst Is Nothing = True Then
+                Dim prcInp As System.Diagnostics.Process
+                prcInp = Process.Start(m_exePath_MacInp, strParams)
+                If prcInp Is Nothing = True Then
                     strErrMsg = "プログラムの起動に失敗しました。" & vbNewLine & strErrMsg
                     '起動失敗時
                     Exit Sub
                 End If
-                prcUriAst.Dispose()
+                prcInp.Dispose()
 
                 '起動データを読込む(取得できるまでループ)
                 Dim iCount As Integer = 0
