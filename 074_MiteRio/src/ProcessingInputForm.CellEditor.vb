@@ -550,11 +550,11 @@ Partial Public Class ProcessingInputForm
                             ' for example, -1 × 1 = -1 gives negative, and -1 × -1 = 1 gives
                             ' no control. When either sign is 0 the product is 0, and the
                             ' category's own amount sign is used instead.
-                            Dim knsInitSing As Integer = m_DenkuMac(SelectedDenkuIdx).SUR_FUGO * m_DenkuMac(SelectedDenkuIdx).TANKA_FUGO
-                            If knsInitSing = 0 Then
-                                knsInitSing = m_DenkuMac(SelectedDenkuIdx).KNG_FUGO
+                            Dim kngFugo As Integer = m_DenkuMac(SelectedDenkuIdx).SUR_FUGO * m_DenkuMac(SelectedDenkuIdx).TANKA_FUGO
+                            If kngFugo = 0 Then
+                                kngFugo = m_DenkuMac(SelectedDenkuIdx).KNG_FUGO
                             End If
-                            If knsInitSing = -1 AndAlso CellValue <= 0 Then
+                            If kngFugo = -1 AndAlso CellValue <= 0 Then
                                 signControl = GrapeCity.Win.Editors.ValueSignControl.Negative
                             Else
                                 signControl = GrapeCity.Win.Editors.ValueSignControl.NoControl
