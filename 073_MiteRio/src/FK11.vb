@@ -29,7 +29,7 @@ Module FK11
         Dim intRtn As Integer
         Dim comRtn As Com01Def.Com01Err
         Dim strSQL As String = ""
-        Dim udsTorikomiSKF As DataSet = Nothing
+        Dim dst As DataSet = Nothing
         Dim r1 As DataRow
 
         Try
@@ -61,8 +61,8 @@ Module FK11
             strSQL = strSQL & " M53.HIN_CD = '" & EscSql(Trim(PI_HinCd)) & "' AND "
             strSQL = strSQL & " M53.KAISYA_CD = '" & EscSql(gstrKaiCd) & "' "
 
-            udsTorikomiSKF = New DataSet
-            comRtn = gcnnMain.ExecuteAdapter(strSQL, udsTorikomiSKF, "")
+            dst = New DataSet
+            comRtn = gcnnMain.ExecuteAdapter(strSQL, dst, "")
             If comRtn <> 0 Then
                 ' Only Inv is accepted as a successful "nothing found". Any other nonzero result
                 ' keeps -255 and sets the message.
@@ -77,7 +77,7 @@ Module FK11
             End If
 
             ' If more than one M53 row matched, only the first row returned is used.
-            r1 = udsTorikomiSKF.Tables(0).Rows(0)
+            r1 = dst.Tables(0).Rows(0)
 
             ' The codes are stored trimmed, so they compare equal to the trimmed arguments used in
             ' the filter.
@@ -107,9 +107,9 @@ Module FK11
             ' Errors from Dispose are swallowed, so cleanup can never replace the return value or
             ' the message set above.
             Try
-                If udsTorikomiSKF IsNot Nothing Then
-                    udsTorikomiSKF.Dispose()
-                    udsTorikomiSKF = Nothing
+                If dst IsNot Nothing Then
+                    dst.Dispose()
+                    dst = Nothing
                 End If
             Catch ex As Exception
             End Try
@@ -155,7 +155,7 @@ Module FK11
         Dim intRtn As Integer
         Dim comRtn As Com01Def.Com01Err
         Dim strSQL As String = ""
-        Dim udsTorikomiSKF As DataSet = Nothing
+        Dim dst As DataSet = Nothing
         Dim r1 As DataRow
 
         Try
@@ -252,8 +252,8 @@ Module FK11
             ' above depends on it to complete the clause.
             strSQL = strSQL & " R31.KAISYA_CD = '" & EscSql(gstrKaiCd) & "' "
 
-            udsTorikomiSKF = New DataSet
-            comRtn = gcnnMain.ExecuteAdapter(strSQL, udsTorikomiSKF, "")
+            dst = New DataSet
+            comRtn = gcnnMain.ExecuteAdapter(strSQL, dst, "")
             If comRtn <> 0 Then
                 If comRtn = Com01Def.Com01Err.Inv Then
                     '' 取得データ無
@@ -267,7 +267,7 @@ Module FK11
 
             ' An aggregate without GROUP BY returns exactly one row even when nothing matches, so
             ' Rows(0) exists whenever the query succeeded.
-            r1 = udsTorikomiSKF.Tables(0).Rows(0)
+            r1 = dst.Tables(0).Rows(0)
 
             ' The codes echo the trimmed arguments rather than coming from the data, so they are
             ' filled even when no rows matched.
@@ -288,9 +288,9 @@ Module FK11
             End With
         Finally
             Try
-                If udsTorikomiSKF IsNot Nothing Then
-                    udsTorikomiSKF.Dispose()
-                    udsTorikomiSKF = Nothing
+                If dst IsNot Nothing Then
+                    dst.Dispose()
+                    dst = Nothing
                 End If
             Catch ex As Exception
             End Try
@@ -335,7 +335,7 @@ Module FK11
         Dim strSUN As String = ""
         Dim strKurikosi As String = ""
         Dim strSyukka As String = ""
-        Dim udsTorikomiSKF As DataSet = Nothing
+        Dim dst As DataSet = Nothing
         Dim r1 As DataRow
 
         Try
@@ -565,8 +565,8 @@ Module FK11
 
             strSQL = strSQL & " ) AS GOKEI "
 
-            udsTorikomiSKF = New DataSet
-            comRtn = gcnnMain.ExecuteAdapter(strSQL, udsTorikomiSKF, "")
+            dst = New DataSet
+            comRtn = gcnnMain.ExecuteAdapter(strSQL, dst, "")
             If comRtn <> 0 Then
                 If comRtn = Com01Def.Com01Err.Inv Then
                     '' 取得データ無
@@ -580,7 +580,7 @@ Module FK11
 
             ' The outer query is itself an aggregate without GROUP BY, so it always yields exactly
             ' one row.
-            r1 = udsTorikomiSKF.Tables(0).Rows(0)
+            r1 = dst.Tables(0).Rows(0)
 
             PO_RuikeiSum.SOUKO_CD = Trim(PI_SoukoCd)
             PO_RuikeiSum.HIN_CD = Trim(PI_HinCd)
@@ -604,9 +604,9 @@ Module FK11
             End With
         Finally
             Try
-                If udsTorikomiSKF IsNot Nothing Then
-                    udsTorikomiSKF.Dispose()
-                    udsTorikomiSKF = Nothing
+                If dst IsNot Nothing Then
+                    dst.Dispose()
+                    dst = Nothing
                 End If
             Catch ex As Exception
             End Try
@@ -768,7 +768,7 @@ Module FK11
         Dim intRtn As Integer
         Dim comRtn As Com01Def.Com01Err
         Dim strSQL As String = ""
-        Dim udsTorikomiSKF As DataSet = Nothing
+        Dim dst As DataSet = Nothing
         Dim r1 As DataRow
 
         Try
@@ -824,8 +824,8 @@ Module FK11
             ' same company.
             strSQL = strSQL & " D06.KAISYA_CD = '" & EscSql(gstrKaiCd) & "' "
 
-            udsTorikomiSKF = New DataSet
-            comRtn = gcnnMain.ExecuteAdapter(strSQL, udsTorikomiSKF, "")
+            dst = New DataSet
+            comRtn = gcnnMain.ExecuteAdapter(strSQL, dst, "")
             If comRtn <> 0 Then
                 If comRtn = Com01Def.Com01Err.Inv Then
                     '' 取得データ無
@@ -840,7 +840,7 @@ Module FK11
 
             ' The aggregate always returns one row, so Rows(0) is present after a successful
             ' query.
-            r1 = udsTorikomiSKF.Tables(0).Rows(0)
+            r1 = dst.Tables(0).Rows(0)
 
             PO_JyuSur = CDec(r1("JYU_SUR"))
             PO_JyuJur = CDec(r1("JYU_JUR"))
@@ -856,9 +856,9 @@ Module FK11
             End With
         Finally
             Try
-                If udsTorikomiSKF IsNot Nothing Then
-                    udsTorikomiSKF.Dispose()
-                    udsTorikomiSKF = Nothing
+                If dst IsNot Nothing Then
+                    dst.Dispose()
+                    dst = Nothing
                 End If
             Catch ex As Exception
             End Try
@@ -900,7 +900,7 @@ Module FK11
         Dim intRtn As Integer
         Dim comRtn As Com01Def.Com01Err
         Dim strSQL As String = ""
-        Dim udsTorikomiSKF As DataSet = Nothing
+        Dim dst As DataSet = Nothing
         Dim r1 As DataRow
 
         Try
@@ -971,8 +971,8 @@ Module FK11
 
             strSQL = strSQL & " D06.KAISYA_CD = '" & EscSql(gstrKaiCd) & "' "
 
-            udsTorikomiSKF = New DataSet
-            comRtn = gcnnMain.ExecuteAdapter(strSQL, udsTorikomiSKF, "")
+            dst = New DataSet
+            comRtn = gcnnMain.ExecuteAdapter(strSQL, dst, "")
             If comRtn <> 0 Then
                 If comRtn = Com01Def.Com01Err.Inv Then
                     '' 取得データ無
@@ -984,7 +984,7 @@ Module FK11
                 Exit Function
             End If
 
-            r1 = udsTorikomiSKF.Tables(0).Rows(0)
+            r1 = dst.Tables(0).Rows(0)
 
             ' All three sums come from D08, so the weight and length sold are taken from the sales
             ' side, not derived from the order line.
@@ -1002,9 +1002,9 @@ Module FK11
             End With
         Finally
             Try
-                If udsTorikomiSKF IsNot Nothing Then
-                    udsTorikomiSKF.Dispose()
-                    udsTorikomiSKF = Nothing
+                If dst IsNot Nothing Then
+                    dst.Dispose()
+                    dst = Nothing
                 End If
             Catch ex As Exception
             End Try
@@ -1177,7 +1177,7 @@ Module FK11
         Dim intRtn As Integer
         Dim comRtn As Com01Def.Com01Err
         Dim strSQL As String = ""
-        Dim udsTorikomiSKF As DataSet = Nothing
+        Dim dst As DataSet = Nothing
         Dim r1 As DataRow
 
         Try
@@ -1245,8 +1245,8 @@ Module FK11
             ' The company is taken from D22. The join on KAISYA_CD forces the D21 header to match.
             strSQL = strSQL & " D22.KAISYA_CD = '" & EscSql(gstrKaiCd) & "' "
 
-            udsTorikomiSKF = New DataSet
-            comRtn = gcnnMain.ExecuteAdapter(strSQL, udsTorikomiSKF, "")
+            dst = New DataSet
+            comRtn = gcnnMain.ExecuteAdapter(strSQL, dst, "")
             If comRtn <> 0 Then
                 If comRtn = Com01Def.Com01Err.Inv Then
                     '' 取得データ無
@@ -1260,7 +1260,7 @@ Module FK11
 
             ' The aggregate always returns one row, so Rows(0) is present after a successful
             ' query.
-            r1 = udsTorikomiSKF.Tables(0).Rows(0)
+            r1 = dst.Tables(0).Rows(0)
 
             PO_HtuSur = CDec(r1("HTU_SUR"))
             PO_HtuJur = CDec(r1("HTU_JUR"))
@@ -1276,9 +1276,9 @@ Module FK11
             End With
         Finally
             Try
-                If udsTorikomiSKF IsNot Nothing Then
-                    udsTorikomiSKF.Dispose()
-                    udsTorikomiSKF = Nothing
+                If dst IsNot Nothing Then
+                    dst.Dispose()
+                    dst = Nothing
                 End If
             Catch ex As Exception
             End Try
@@ -1324,7 +1324,7 @@ Module FK11
         Dim intRtn As Integer
         Dim comRtn As Com01Def.Com01Err
         Dim strSQL As String = ""
-        Dim udsTorikomiSKF As DataSet = Nothing
+        Dim dst As DataSet = Nothing
         Dim r1 As DataRow
 
         Try
@@ -1411,8 +1411,8 @@ Module FK11
             ' company.
             strSQL = strSQL & " D31.KAISYA_CD = '" & EscSql(gstrKaiCd) & "' "
 
-            udsTorikomiSKF = New DataSet
-            comRtn = gcnnMain.ExecuteAdapter(strSQL, udsTorikomiSKF, "")
+            dst = New DataSet
+            comRtn = gcnnMain.ExecuteAdapter(strSQL, dst, "")
             If comRtn <> 0 Then
                 If comRtn = Com01Def.Com01Err.Inv Then
                     '' 取得データ無
@@ -1424,7 +1424,7 @@ Module FK11
                 Exit Function
             End If
 
-            r1 = udsTorikomiSKF.Tables(0).Rows(0)
+            r1 = dst.Tables(0).Rows(0)
 
             PO_SirSur = CDec(r1("SIR_SUR"))
             PO_SirJur = CDec(r1("SIR_JUR"))
@@ -1440,9 +1440,9 @@ Module FK11
             End With
         Finally
             Try
-                If udsTorikomiSKF IsNot Nothing Then
-                    udsTorikomiSKF.Dispose()
-                    udsTorikomiSKF = Nothing
+                If dst IsNot Nothing Then
+                    dst.Dispose()
+                    dst = Nothing
                 End If
             Catch ex As Exception
             End Try
@@ -1603,7 +1603,7 @@ Module FK11
         Dim intRtn As Integer
         Dim comRtn As Com01Def.Com01Err
         Dim strSQL As String = ""
-        Dim udsTorikomiSKF As DataSet = Nothing
+        Dim dst As DataSet = Nothing
         Dim r1 As DataRow
 
         Try
@@ -1654,8 +1654,8 @@ Module FK11
 
             strSQL = strSQL & " D06.KAISYA_CD = '" & EscSql(gstrKaiCd) & "' "
 
-            udsTorikomiSKF = New DataSet
-            comRtn = gcnnMain.ExecuteAdapter(strSQL, udsTorikomiSKF, "")
+            dst = New DataSet
+            comRtn = gcnnMain.ExecuteAdapter(strSQL, dst, "")
             If comRtn <> 0 Then
                 If comRtn = Com01Def.Com01Err.Inv Then
                     '' 取得データ無
@@ -1670,7 +1670,7 @@ Module FK11
 
             ' The aggregate always returns one row, so Rows(0) is present after a successful
             ' query.
-            r1 = udsTorikomiSKF.Tables(0).Rows(0)
+            r1 = dst.Tables(0).Rows(0)
 
             PO_JyuSur = CDec(r1("JYU_SUR"))
             PO_JyuJur = CDec(r1("JYU_JUR"))
@@ -1687,9 +1687,9 @@ Module FK11
             End With
         Finally
             Try
-                If udsTorikomiSKF IsNot Nothing Then
-                    udsTorikomiSKF.Dispose()
-                    udsTorikomiSKF = Nothing
+                If dst IsNot Nothing Then
+                    dst.Dispose()
+                    dst = Nothing
                 End If
             Catch ex As Exception
             End Try
@@ -1731,7 +1731,7 @@ Module FK11
         Dim intRtn As Integer
         Dim comRtn As Com01Def.Com01Err
         Dim strSQL As String = ""
-        Dim udsTorikomiSKF As DataSet = Nothing
+        Dim dst As DataSet = Nothing
         Dim r1 As DataRow
 
         Try
@@ -1799,8 +1799,8 @@ Module FK11
 
             strSQL = strSQL & " D06.KAISYA_CD = '" & EscSql(gstrKaiCd) & "' "
 
-            udsTorikomiSKF = New DataSet
-            comRtn = gcnnMain.ExecuteAdapter(strSQL, udsTorikomiSKF, "")
+            dst = New DataSet
+            comRtn = gcnnMain.ExecuteAdapter(strSQL, dst, "")
             If comRtn <> 0 Then
                 If comRtn = Com01Def.Com01Err.Inv Then
                     '' 取得データ無
@@ -1812,7 +1812,7 @@ Module FK11
                 Exit Function
             End If
 
-            r1 = udsTorikomiSKF.Tables(0).Rows(0)
+            r1 = dst.Tables(0).Rows(0)
 
             PO_UriSur = CDec(r1("URI_SUR"))
             PO_UriJur = CDec(r1("URI_JUR"))
@@ -1828,9 +1828,9 @@ Module FK11
             End With
         Finally
             Try
-                If udsTorikomiSKF IsNot Nothing Then
-                    udsTorikomiSKF.Dispose()
-                    udsTorikomiSKF = Nothing
+                If dst IsNot Nothing Then
+                    dst.Dispose()
+                    dst = Nothing
                 End If
             Catch ex As Exception
             End Try
@@ -2003,7 +2003,7 @@ Module FK11
         Dim intRtn As Integer
         Dim comRtn As Com01Def.Com01Err
         Dim strSQL As String = ""
-        Dim udsTorikomiSKF As DataSet = Nothing
+        Dim dst As DataSet = Nothing
         Dim r1 As DataRow
 
         Try
@@ -2066,8 +2066,8 @@ Module FK11
 
             strSQL = strSQL & " D22.KAISYA_CD = '" & EscSql(gstrKaiCd) & "' "
 
-            udsTorikomiSKF = New DataSet
-            comRtn = gcnnMain.ExecuteAdapter(strSQL, udsTorikomiSKF, "")
+            dst = New DataSet
+            comRtn = gcnnMain.ExecuteAdapter(strSQL, dst, "")
             If comRtn <> 0 Then
                 If comRtn = Com01Def.Com01Err.Inv Then
                     '' 取得データ無
@@ -2081,7 +2081,7 @@ Module FK11
 
             ' The aggregate always returns one row, so Rows(0) is present after a successful
             ' query.
-            r1 = udsTorikomiSKF.Tables(0).Rows(0)
+            r1 = dst.Tables(0).Rows(0)
 
             PO_HtuSur = CDec(r1("HTU_SUR"))
             PO_HtuJur = CDec(r1("HTU_JUR"))
@@ -2097,9 +2097,9 @@ Module FK11
             End With
         Finally
             Try
-                If udsTorikomiSKF IsNot Nothing Then
-                    udsTorikomiSKF.Dispose()
-                    udsTorikomiSKF = Nothing
+                If dst IsNot Nothing Then
+                    dst.Dispose()
+                    dst = Nothing
                 End If
             Catch ex As Exception
             End Try
@@ -2145,7 +2145,7 @@ Module FK11
         Dim intRtn As Integer
         Dim comRtn As Com01Def.Com01Err
         Dim strSQL As String = ""
-        Dim udsTorikomiSKF As DataSet = Nothing
+        Dim dst As DataSet = Nothing
         Dim r1 As DataRow
 
         Try
@@ -2226,8 +2226,8 @@ Module FK11
             ' The company is taken from D31. The joins carry it to the other three tables.
             strSQL = strSQL & " D31.KAISYA_CD = '" & EscSql(gstrKaiCd) & "' "
 
-            udsTorikomiSKF = New DataSet
-            comRtn = gcnnMain.ExecuteAdapter(strSQL, udsTorikomiSKF, "")
+            dst = New DataSet
+            comRtn = gcnnMain.ExecuteAdapter(strSQL, dst, "")
             If comRtn <> 0 Then
                 If comRtn = Com01Def.Com01Err.Inv Then
                     '' 取得データ無
@@ -2239,7 +2239,7 @@ Module FK11
                 Exit Function
             End If
 
-            r1 = udsTorikomiSKF.Tables(0).Rows(0)
+            r1 = dst.Tables(0).Rows(0)
 
             PO_SirSur = CDec(r1("SIR_SUR"))
             PO_SirJur = CDec(r1("SIR_JUR"))
@@ -2255,9 +2255,9 @@ Module FK11
             End With
         Finally
             Try
-                If udsTorikomiSKF IsNot Nothing Then
-                    udsTorikomiSKF.Dispose()
-                    udsTorikomiSKF = Nothing
+                If dst IsNot Nothing Then
+                    dst.Dispose()
+                    dst = Nothing
                 End If
             Catch ex As Exception
             End Try
@@ -2294,7 +2294,7 @@ Module FK11
         Dim intRtn As Integer
         Dim comRtn As Com01Def.Com01Err
         Dim strSQL As String = ""
-        Dim udsTorikomiSKF As DataSet = Nothing
+        Dim dst As DataSet = Nothing
         Dim r1 As DataRow
 
         Try
@@ -2326,8 +2326,8 @@ Module FK11
             strSQL = strSQL & " R31.DEN_BNR_CD = '5' AND "     ' 売上のみを対象とする
             strSQL = strSQL & " R31.KAISYA_CD = '" & EscSql(gstrKaiCd) & "' "
 
-            udsTorikomiSKF = New DataSet
-            comRtn = gcnnMain.ExecuteAdapter(strSQL, udsTorikomiSKF, "")
+            dst = New DataSet
+            comRtn = gcnnMain.ExecuteAdapter(strSQL, dst, "")
             If comRtn <> 0 Then
                 If comRtn = Com01Def.Com01Err.Inv Then
                     '' 取得データ無
@@ -2341,7 +2341,7 @@ Module FK11
 
             ' The sign is flipped after summing. A class-5 total of -12 is returned as 12, and 12
             ' is returned as -12.
-            r1 = udsTorikomiSKF.Tables(0).Rows(0)
+            r1 = dst.Tables(0).Rows(0)
 
             '' 2022.12 口座住所№7 数量・重量・長さを-1掛けする
             PO_UriRuiSur = CDec(r1("SUR")) * -1
@@ -2358,9 +2358,9 @@ Module FK11
             End With
         Finally
             Try
-                If udsTorikomiSKF IsNot Nothing Then
-                    udsTorikomiSKF.Dispose()
-                    udsTorikomiSKF = Nothing
+                If dst IsNot Nothing Then
+                    dst.Dispose()
+                    dst = Nothing
                 End If
             Catch ex As Exception
             End Try
