@@ -33,7 +33,7 @@ Module MonthlyInventoryModule
                                       , ByRef PO_ErrMsg As String) As Integer
 
         Dim intRtn As Integer = -255
-        Dim CL01 As New System.Text.StringBuilder
+        Dim sbSql As New System.Text.StringBuilder
         Dim strKikanFrom As String = ""
         Dim frmWait As FRM_COM09_001 = Nothing
 
@@ -52,10 +52,10 @@ Module MonthlyInventoryModule
             '前処理
             'ワークの削除
             '----------------------------------------------------------------------------
-            CL01.Length = 0
-            CL01.AppendLine("DELETE FROM WF10_ZAIKO_TNK WHERE KAISYA_CD ='" & gstrKaiCd & "' ")
+            sbSql.Length = 0
+            sbSql.AppendLine("DELETE FROM WF10_ZAIKO_TNK WHERE KAISYA_CD ='" & gstrKaiCd & "' ")
 
-            If gcnnMain.RunSql(CL01.ToString, 0) <> 0 Then
+            If gcnnMain.RunSql(sbSql.ToString, 0) <> 0 Then
                 PO_ErrMsg = "ワークの削除に失敗しました"
                 Exit Try
             End If
@@ -70,9 +70,9 @@ Module MonthlyInventoryModule
             bolTrans = True
 
             '在庫テーブルの削除
-            CL01.Length = 0
-            CL01.AppendLine("DELETE FROM M65_HIN_ZAIKO_TNK WHERE KAISYA_CD ='" & gstrKaiCd & "' AND ZAIKO_YM ='" & PI_SimeYM & "' ")
-            If gcnnMain.RunSql(CL01.ToString, 0) <> 0 Then
+            sbSql.Length = 0
+            sbSql.AppendLine("DELETE FROM M65_HIN_ZAIKO_TNK WHERE KAISYA_CD ='" & gstrKaiCd & "' AND ZAIKO_YM ='" & PI_SimeYM & "' ")
+            If gcnnMain.RunSql(sbSql.ToString, 0) <> 0 Then
                 PO_ErrMsg = "在庫テーブルの削除に失敗しました"
                 Exit Try
             End If
@@ -178,37 +178,37 @@ Module MonthlyInventoryModule
     ''============================================================
     Private Function InsertZenZanZaiko_For_KaisiZaiko(ByRef PO_ErrMsg As String) As Integer
 
-        Dim CL01 As New System.Text.StringBuilder
+        Dim sbSql As New System.Text.StringBuilder
         Dim intRtn As Integer = -255
 
         Try
             PO_ErrMsg = ""
 
-            CL01.Length = 0
-            CL01.AppendLine(" INSERT INTO 　")
-            CL01.AppendLine(" WF10_ZAIKO_TNK(　")
-            CL01.AppendLine(" KAISYA_CD,　")
-            CL01.AppendLine(" DATA_KBN,　")
-            CL01.AppendLine(" HIN_CD,　")
-            CL01.AppendLine(" ZEN_ZAN_SUR,　")
-            CL01.AppendLine(" ZEN_ZAN_JUR,　")
-            CL01.AppendLine(" ZEN_ZAN_KIN　")
-            CL01.AppendLine(" )　")
-            CL01.AppendLine(" SELECT 　")
-            CL01.AppendLine(" '" & gstrKaiCd & "' AS KAISYA_CD,　")
-            CL01.AppendLine(" " & CStr(enmDataFl.ZenZan) & " AS DATA_KBN,　")
-            CL01.AppendLine(" R31.HIN_CD,　")
-            CL01.AppendLine(" SUM(R31.SUR) AS INSU,　")
-            CL01.AppendLine(" SUM(R31.JUR) AS JUR,　")
-            CL01.AppendLine(" SUM(R31.ZEIOFF) AS ZEIOFF　")
-            CL01.AppendLine(" FROM R31_SOUKO_HIN AS R31　")
-            CL01.AppendLine(" WHERE 　")
-            CL01.AppendLine(" R31.DATA_NO=0 AND　")
-            CL01.AppendLine(" R31.KAISYA_CD='" & gstrKaiCd & "'　")
-            CL01.AppendLine(" GROUP BY 　")
-            CL01.AppendLine(" R31.HIN_CD　")
+            sbSql.Length = 0
+            sbSql.AppendLine(" INSERT INTO 　")
+            sbSql.AppendLine(" WF10_ZAIKO_TNK(　")
+            sbSql.AppendLine(" KAISYA_CD,　")
+            sbSql.AppendLine(" DATA_KBN,　")
+            sbSql.AppendLine(" HIN_CD,　")
+            sbSql.AppendLine(" ZEN_ZAN_SUR,　")
+            sbSql.AppendLine(" ZEN_ZAN_JUR,　")
+            sbSql.AppendLine(" ZEN_ZAN_KIN　")
+            sbSql.AppendLine(" )　")
+            sbSql.AppendLine(" SELECT 　")
+            sbSql.AppendLine(" '" & gstrKaiCd & "' AS KAISYA_CD,　")
+            sbSql.AppendLine(" " & CStr(enmDataFl.ZenZan) & " AS DATA_KBN,　")
+            sbSql.AppendLine(" R31.HIN_CD,　")
+            sbSql.AppendLine(" SUM(R31.SUR) AS INSU,　")
+            sbSql.AppendLine(" SUM(R31.JUR) AS JUR,　")
+            sbSql.AppendLine(" SUM(R31.ZEIOFF) AS ZEIOFF　")
+            sbSql.AppendLine(" FROM R31_SOUKO_HIN AS R31　")
+            sbSql.AppendLine(" WHERE 　")
+            sbSql.AppendLine(" R31.DATA_NO=0 AND　")
+            sbSql.AppendLine(" R31.KAISYA_CD='" & gstrKaiCd & "'　")
+            sbSql.AppendLine(" GROUP BY 　")
+            sbSql.AppendLine(" R31.HIN_CD　")
 
-            If gcnnMain.RunSql(CL01.ToString, 0) <> 0 Then
+            If gcnnMain.RunSql(sbSql.ToString, 0) <> 0 Then
                 PO_ErrMsg = "ワークの追加に失敗しいました（前月在庫）"
                 Exit Try
             End If
@@ -239,35 +239,35 @@ Module MonthlyInventoryModule
     ''============================================================
     Private Function InsertZenZanZaiko_For_ZaikoTabl(ByVal PI_LastMonth As String, ByRef PO_ErrMsg As String) As Integer
 
-        Dim CL01 As New System.Text.StringBuilder
+        Dim sbSql As New System.Text.StringBuilder
         Dim intRtn As Integer = -255
 
         Try
             PO_ErrMsg = ""
 
-            CL01.Length = 0
-            CL01.AppendLine(" INSERT INTO 　")
-            CL01.AppendLine(" WF10_ZAIKO_TNK(　")
-            CL01.AppendLine(" KAISYA_CD,　")
-            CL01.AppendLine(" DATA_KBN,　")
-            CL01.AppendLine(" HIN_CD,　")
-            CL01.AppendLine(" ZEN_ZAN_SUR,　")
-            CL01.AppendLine(" ZEN_ZAN_JUR,　")
-            CL01.AppendLine(" ZEN_ZAN_KIN　")
-            CL01.AppendLine(" )　")
-            CL01.AppendLine(" SELECT 　")
-            CL01.AppendLine(" '" & gstrKaiCd & "' AS KAISYA_CD,　")
-            CL01.AppendLine(" " & CStr(enmDataFl.ZenZan) & " AS DATA_KBN,　")
-            CL01.AppendLine(" M63.HIN_CD,　")
-            CL01.AppendLine(" M63.ZAIKO_SUR AS INSU,　")
-            CL01.AppendLine(" M63.ZAIKO_JUR AS JUR,　")
-            CL01.AppendLine(" M63.ZAIKO_KIN AS ZEIOFF　")
-            CL01.AppendLine(" FROM M65_HIN_ZAIKO_TNK AS M63　")
-            CL01.AppendLine(" WHERE 　")
-            CL01.AppendLine(" M63.ZAIKO_YM='" & PI_LastMonth & "' AND　")
-            CL01.AppendLine(" M63.KAISYA_CD='" & gstrKaiCd & "'　")
+            sbSql.Length = 0
+            sbSql.AppendLine(" INSERT INTO 　")
+            sbSql.AppendLine(" WF10_ZAIKO_TNK(　")
+            sbSql.AppendLine(" KAISYA_CD,　")
+            sbSql.AppendLine(" DATA_KBN,　")
+            sbSql.AppendLine(" HIN_CD,　")
+            sbSql.AppendLine(" ZEN_ZAN_SUR,　")
+            sbSql.AppendLine(" ZEN_ZAN_JUR,　")
+            sbSql.AppendLine(" ZEN_ZAN_KIN　")
+            sbSql.AppendLine(" )　")
+            sbSql.AppendLine(" SELECT 　")
+            sbSql.AppendLine(" '" & gstrKaiCd & "' AS KAISYA_CD,　")
+            sbSql.AppendLine(" " & CStr(enmDataFl.ZenZan) & " AS DATA_KBN,　")
+            sbSql.AppendLine(" M63.HIN_CD,　")
+            sbSql.AppendLine(" M63.ZAIKO_SUR AS INSU,　")
+            sbSql.AppendLine(" M63.ZAIKO_JUR AS JUR,　")
+            sbSql.AppendLine(" M63.ZAIKO_KIN AS ZEIOFF　")
+            sbSql.AppendLine(" FROM M65_HIN_ZAIKO_TNK AS M63　")
+            sbSql.AppendLine(" WHERE 　")
+            sbSql.AppendLine(" M63.ZAIKO_YM='" & PI_LastMonth & "' AND　")
+            sbSql.AppendLine(" M63.KAISYA_CD='" & gstrKaiCd & "'　")
 
-            If gcnnMain.RunSql(CL01.ToString, 0) <> 0 Then
+            If gcnnMain.RunSql(sbSql.ToString, 0) <> 0 Then
                 PO_ErrMsg = "ワークの追加に失敗しいました（前月在庫）"
                 Exit Try
             End If
@@ -298,114 +298,114 @@ Module MonthlyInventoryModule
     ''============================================================
     Private Function InsertUkeire_For_SirNsk(ByVal PI_KikanFrom As String, ByRef PO_ErrMsg As String) As Integer
 
-        Dim CL01 As New System.Text.StringBuilder
+        Dim sbSql As New System.Text.StringBuilder
         Dim intRtn As Integer = -255
 
         Try
             PO_ErrMsg = ""
 
-            CL01.Length = 0
-            CL01.AppendLine(" INSERT INTO WF10_ZAIKO_TNK( ")
-            CL01.AppendLine(" KAISYA_CD, ")
-            CL01.AppendLine(" DATA_KBN, ")
-            CL01.AppendLine(" HIN_CD, ")
-            CL01.AppendLine(" SUNPOU_1, ")
-            CL01.AppendLine(" SUNPOU_2, ")
-            CL01.AppendLine(" SUNPOU_3, ")
-            CL01.AppendLine(" SUNPOU_4, ")
-            CL01.AppendLine(" UKEIRE_SUR, ")
-            CL01.AppendLine(" UKEIRE_JUR, ")
-            CL01.AppendLine(" UKEIRE_KIN) ")
-            CL01.AppendLine(" SELECT  ")
-            CL01.AppendLine(" '" & gstrKaiCd & "' AS KAISYA_CD, ")
-            CL01.AppendLine(" " & CStr(enmDataFl.Ukeire) & " AS DATA_KBN, ")
-            CL01.AppendLine(" A.HIN_CD, ")
-            CL01.AppendLine(" A.SUNPOU_1, ")
-            CL01.AppendLine(" A.SUNPOU_2, ")
-            CL01.AppendLine(" A.SUNPOU_3, ")
-            CL01.AppendLine(" A.SUNPOU_4, ")
-            CL01.AppendLine(" ISNULL(SUM(A.INSU),0) AS INSU, ")
-            CL01.AppendLine(" ISNULL(SUM(A.JUR),0) AS JUR, ")
-            CL01.AppendLine(" ISNULL(SUM(A.ZEIOFF),0) AS ZEIOFF ")
-            CL01.AppendLine(" FROM ( ")
+            sbSql.Length = 0
+            sbSql.AppendLine(" INSERT INTO WF10_ZAIKO_TNK( ")
+            sbSql.AppendLine(" KAISYA_CD, ")
+            sbSql.AppendLine(" DATA_KBN, ")
+            sbSql.AppendLine(" HIN_CD, ")
+            sbSql.AppendLine(" SUNPOU_1, ")
+            sbSql.AppendLine(" SUNPOU_2, ")
+            sbSql.AppendLine(" SUNPOU_3, ")
+            sbSql.AppendLine(" SUNPOU_4, ")
+            sbSql.AppendLine(" UKEIRE_SUR, ")
+            sbSql.AppendLine(" UKEIRE_JUR, ")
+            sbSql.AppendLine(" UKEIRE_KIN) ")
+            sbSql.AppendLine(" SELECT  ")
+            sbSql.AppendLine(" '" & gstrKaiCd & "' AS KAISYA_CD, ")
+            sbSql.AppendLine(" " & CStr(enmDataFl.Ukeire) & " AS DATA_KBN, ")
+            sbSql.AppendLine(" A.HIN_CD, ")
+            sbSql.AppendLine(" A.SUNPOU_1, ")
+            sbSql.AppendLine(" A.SUNPOU_2, ")
+            sbSql.AppendLine(" A.SUNPOU_3, ")
+            sbSql.AppendLine(" A.SUNPOU_4, ")
+            sbSql.AppendLine(" ISNULL(SUM(A.INSU),0) AS INSU, ")
+            sbSql.AppendLine(" ISNULL(SUM(A.JUR),0) AS JUR, ")
+            sbSql.AppendLine(" ISNULL(SUM(A.ZEIOFF),0) AS ZEIOFF ")
+            sbSql.AppendLine(" FROM ( ")
 
             '仕入
-            CL01.AppendLine(" SELECT  ")
-            CL01.AppendLine(" HIN_CD, ")
-            CL01.AppendLine(" SUNPOU_1, ")
-            CL01.AppendLine(" SUNPOU_2, ")
-            CL01.AppendLine(" SUNPOU_3, ")
-            CL01.AppendLine(" SUNPOU_4, ")
+            sbSql.AppendLine(" SELECT  ")
+            sbSql.AppendLine(" HIN_CD, ")
+            sbSql.AppendLine(" SUNPOU_1, ")
+            sbSql.AppendLine(" SUNPOU_2, ")
+            sbSql.AppendLine(" SUNPOU_3, ")
+            sbSql.AppendLine(" SUNPOU_4, ")
 
             'ただし、補助区分が112と122の時はゼロとします。
-            CL01.AppendLine(" CASE WHEN D31.KAKOU_FL =" & CStr(0) & " THEN ")
-            CL01.AppendLine("      CASE WHEN D32.DENKU_CD IN('112','122') THEN 0 ELSE D32.INSU END ")
-            CL01.AppendLine(" ELSE 0 END INSU,")
-            CL01.AppendLine(" CASE WHEN D31.KAKOU_FL =" & CStr(0) & " THEN ")
-            CL01.AppendLine("      CASE WHEN D32.DENKU_CD IN('112','122') THEN 0 ELSE D32.JUR END ")
-            CL01.AppendLine(" ELSE 0 END JUR,")
+            sbSql.AppendLine(" CASE WHEN D31.KAKOU_FL =" & CStr(0) & " THEN ")
+            sbSql.AppendLine("      CASE WHEN D32.DENKU_CD IN('112','122') THEN 0 ELSE D32.INSU END ")
+            sbSql.AppendLine(" ELSE 0 END INSU,")
+            sbSql.AppendLine(" CASE WHEN D31.KAKOU_FL =" & CStr(0) & " THEN ")
+            sbSql.AppendLine("      CASE WHEN D32.DENKU_CD IN('112','122') THEN 0 ELSE D32.JUR END ")
+            sbSql.AppendLine(" ELSE 0 END JUR,")
 
-            CL01.AppendLine(" ZEIOFF ")
-            CL01.AppendLine(" FROM D32_SIR_BD AS D32 ")
-            CL01.AppendLine(" INNER JOIN D31_SIR_HD AS D31 ON  ")
-            CL01.AppendLine(" D31.DATA_NO = D32.DATA_NO AND  ")
-            CL01.AppendLine(" D31.KAISYA_CD ='" & gstrKaiCd & "' ")
-            CL01.AppendLine(" WHERE  ")
-            CL01.AppendLine(" D32.SOUKO_CD <>'' AND  ")
-            CL01.AppendLine(" D32.LINE_NO < " & gunyTAX_LAST_LINE_NO & " AND  ")
-            CL01.AppendLine(" D31.DEN_YMD >= '" & PI_KikanFrom & "' AND D31.DEN_YMD <= '" & g_strKikanTo & "' AND ")
-            CL01.AppendLine(" D32.KAISYA_CD = '" & gstrKaiCd & "' ")
+            sbSql.AppendLine(" ZEIOFF ")
+            sbSql.AppendLine(" FROM D32_SIR_BD AS D32 ")
+            sbSql.AppendLine(" INNER JOIN D31_SIR_HD AS D31 ON  ")
+            sbSql.AppendLine(" D31.DATA_NO = D32.DATA_NO AND  ")
+            sbSql.AppendLine(" D31.KAISYA_CD ='" & gstrKaiCd & "' ")
+            sbSql.AppendLine(" WHERE  ")
+            sbSql.AppendLine(" D32.SOUKO_CD <>'' AND  ")
+            sbSql.AppendLine(" D32.LINE_NO < " & gunyTAX_LAST_LINE_NO & " AND  ")
+            sbSql.AppendLine(" D31.DEN_YMD >= '" & PI_KikanFrom & "' AND D31.DEN_YMD <= '" & g_strKikanTo & "' AND ")
+            sbSql.AppendLine(" D32.KAISYA_CD = '" & gstrKaiCd & "' ")
 
-            CL01.AppendLine(" UNION ALL ")
+            sbSql.AppendLine(" UNION ALL ")
 
             '返品
-            CL01.AppendLine(" SELECT  ")
-            CL01.AppendLine(" R31.HIN_CD, ")
-            CL01.AppendLine(" R31.SUNPOU_1, ")
-            CL01.AppendLine(" R31.SUNPOU_2, ")
-            CL01.AppendLine(" R31.SUNPOU_3, ")
-            CL01.AppendLine(" R31.SUNPOU_4, ")
-            CL01.AppendLine(" R31.SUR AS INSU, ")
-            CL01.AppendLine(" R31.JUR AS JUR, ")
-            CL01.AppendLine(" R31.ZEIOFF AS ZEIOFF ")
-            CL01.AppendLine(" FROM R31_SOUKO_HIN AS R31 ")
-            CL01.AppendLine(" LEFT JOIN D41_NYUSYU_HD AS D41 ON  ")
-            CL01.AppendLine(" R31.DEN_BNR_CD ='7' AND  ")
-            CL01.AppendLine(" D41.DATA_NO =R31.DATA_NO AND  ")
-            CL01.AppendLine(" D41.KAISYA_CD='" & gstrKaiCd & "'  ")
-            CL01.AppendLine(" WHERE  ")
-            CL01.AppendLine(" D41.DENKU_CD <> '710' AND  ")
-            CL01.AppendLine(" R31.DENKU_CD IN('711') AND  ")
-            CL01.AppendLine(" R31.INOUT_YMD >= '" & PI_KikanFrom & "' AND R31.INOUT_YMD <= '" & g_strKikanTo & "' AND ")
-            CL01.AppendLine(" R31.KAISYA_CD ='" & gstrKaiCd & "'   ")
+            sbSql.AppendLine(" SELECT  ")
+            sbSql.AppendLine(" R31.HIN_CD, ")
+            sbSql.AppendLine(" R31.SUNPOU_1, ")
+            sbSql.AppendLine(" R31.SUNPOU_2, ")
+            sbSql.AppendLine(" R31.SUNPOU_3, ")
+            sbSql.AppendLine(" R31.SUNPOU_4, ")
+            sbSql.AppendLine(" R31.SUR AS INSU, ")
+            sbSql.AppendLine(" R31.JUR AS JUR, ")
+            sbSql.AppendLine(" R31.ZEIOFF AS ZEIOFF ")
+            sbSql.AppendLine(" FROM R31_SOUKO_HIN AS R31 ")
+            sbSql.AppendLine(" LEFT JOIN D41_NYUSYU_HD AS D41 ON  ")
+            sbSql.AppendLine(" R31.DEN_BNR_CD ='7' AND  ")
+            sbSql.AppendLine(" D41.DATA_NO =R31.DATA_NO AND  ")
+            sbSql.AppendLine(" D41.KAISYA_CD='" & gstrKaiCd & "'  ")
+            sbSql.AppendLine(" WHERE  ")
+            sbSql.AppendLine(" D41.DENKU_CD <> '710' AND  ")
+            sbSql.AppendLine(" R31.DENKU_CD IN('711') AND  ")
+            sbSql.AppendLine(" R31.INOUT_YMD >= '" & PI_KikanFrom & "' AND R31.INOUT_YMD <= '" & g_strKikanTo & "' AND ")
+            sbSql.AppendLine(" R31.KAISYA_CD ='" & gstrKaiCd & "'   ")
 
-            CL01.AppendLine(" UNION ALL ")
+            sbSql.AppendLine(" UNION ALL ")
 
             'R31_SOUKO_HIN	DENKU_CD	D14 卸受入
             '                           A13 総在庫振替
             '                           K13 特殊在庫
             '                           K14 特殊在庫
-            CL01.AppendLine(" SELECT  ")
-            CL01.AppendLine(" R31.HIN_CD, ")
-            CL01.AppendLine(" R31.SUNPOU_1, ")
-            CL01.AppendLine(" R31.SUNPOU_2, ")
-            CL01.AppendLine(" R31.SUNPOU_3, ")
-            CL01.AppendLine(" R31.SUNPOU_4, ")
-            CL01.AppendLine(" R31.SUR AS INSU, ")
-            CL01.AppendLine(" R31.JUR AS JUR, ")
-            CL01.AppendLine(" R31.ZEIOFF AS ZEIOFF ")
-            CL01.AppendLine(" FROM R31_SOUKO_HIN AS R31 ")
+            sbSql.AppendLine(" SELECT  ")
+            sbSql.AppendLine(" R31.HIN_CD, ")
+            sbSql.AppendLine(" R31.SUNPOU_1, ")
+            sbSql.AppendLine(" R31.SUNPOU_2, ")
+            sbSql.AppendLine(" R31.SUNPOU_3, ")
+            sbSql.AppendLine(" R31.SUNPOU_4, ")
+            sbSql.AppendLine(" R31.SUR AS INSU, ")
+            sbSql.AppendLine(" R31.JUR AS JUR, ")
+            sbSql.AppendLine(" R31.ZEIOFF AS ZEIOFF ")
+            sbSql.AppendLine(" FROM R31_SOUKO_HIN AS R31 ")
 
-            CL01.AppendLine(" WHERE  ")
-            CL01.AppendLine(" R31.DENKU_CD IN('D14','A13','K13','K14') AND  ")
-            CL01.AppendLine(" R31.INOUT_YMD >= '" & PI_KikanFrom & "' AND R31.INOUT_YMD <= '" & g_strKikanTo & "' AND ")
-            CL01.AppendLine(" R31.KAISYA_CD ='" & gstrKaiCd & "'   ")
+            sbSql.AppendLine(" WHERE  ")
+            sbSql.AppendLine(" R31.DENKU_CD IN('D14','A13','K13','K14') AND  ")
+            sbSql.AppendLine(" R31.INOUT_YMD >= '" & PI_KikanFrom & "' AND R31.INOUT_YMD <= '" & g_strKikanTo & "' AND ")
+            sbSql.AppendLine(" R31.KAISYA_CD ='" & gstrKaiCd & "'   ")
 
-            CL01.AppendLine(" ) AS A ")
-            CL01.AppendLine(" GROUP BY ")
-            CL01.AppendLine(" A.HIN_CD,A.SUNPOU_1,A.SUNPOU_2,A.SUNPOU_3,A.SUNPOU_4 ")
+            sbSql.AppendLine(" ) AS A ")
+            sbSql.AppendLine(" GROUP BY ")
+            sbSql.AppendLine(" A.HIN_CD,A.SUNPOU_1,A.SUNPOU_2,A.SUNPOU_3,A.SUNPOU_4 ")
 
-            If gcnnMain.RunSql(CL01.ToString, 0) <> 0 Then
+            If gcnnMain.RunSql(sbSql.ToString, 0) <> 0 Then
                 PO_ErrMsg = "ワークの追加に失敗しいました（当月受入）"
                 Exit Try
             End If
@@ -434,46 +434,46 @@ Module MonthlyInventoryModule
     ''============================================================
     Private Function InsertKonZan_For_R31Ruikei(ByRef PO_ErrMsg As String) As Integer
 
-        Dim CL01 As New System.Text.StringBuilder
+        Dim sbSql As New System.Text.StringBuilder
         Dim intRtn As Integer = -255
 
         Try
 
             PO_ErrMsg = ""
 
-            CL01.Length = 0
-            CL01.AppendLine(" INSERT INTO WF10_ZAIKO_TNK( ")
-            CL01.AppendLine(" KAISYA_CD, ")
-            CL01.AppendLine(" DATA_KBN, ")
-            CL01.AppendLine(" HIN_CD, ")
-            CL01.AppendLine(" SUNPOU_1, ")
-            CL01.AppendLine(" SUNPOU_2, ")
-            CL01.AppendLine(" SUNPOU_3, ")
-            CL01.AppendLine(" SUNPOU_4, ")
-            CL01.AppendLine(" KON_ZAN_SUR, ")
-            CL01.AppendLine(" KON_ZAN_JUR, ")
-            CL01.AppendLine(" KON_ZAN_KIN) ")
-            CL01.AppendLine("SELECT  ")
-            CL01.AppendLine("'" & gstrKaiCd & "' AS KAISYA_CD,  ")
-            CL01.AppendLine(" " & CStr(enmDataFl.KonZan) & " AS DATA_KBN, ")
-            CL01.AppendLine("R31.HIN_CD, ")
-            CL01.AppendLine("R31.SUNPOU_1, ")
-            CL01.AppendLine("R31.SUNPOU_2, ")
-            CL01.AppendLine("R31.SUNPOU_3, ")
-            CL01.AppendLine("R31.SUNPOU_4, ")
-            CL01.AppendLine("SUM(R31.SUR) AS INSU, ")
-            CL01.AppendLine("SUM(R31.JUR) AS JUR, ")
-            CL01.AppendLine("SUM(R31.ZEIOFF) AS ZEIOFF ")
-            CL01.AppendLine("FROM R31_SOUKO_HIN AS R31 ")
+            sbSql.Length = 0
+            sbSql.AppendLine(" INSERT INTO WF10_ZAIKO_TNK( ")
+            sbSql.AppendLine(" KAISYA_CD, ")
+            sbSql.AppendLine(" DATA_KBN, ")
+            sbSql.AppendLine(" HIN_CD, ")
+            sbSql.AppendLine(" SUNPOU_1, ")
+            sbSql.AppendLine(" SUNPOU_2, ")
+            sbSql.AppendLine(" SUNPOU_3, ")
+            sbSql.AppendLine(" SUNPOU_4, ")
+            sbSql.AppendLine(" KON_ZAN_SUR, ")
+            sbSql.AppendLine(" KON_ZAN_JUR, ")
+            sbSql.AppendLine(" KON_ZAN_KIN) ")
+            sbSql.AppendLine("SELECT  ")
+            sbSql.AppendLine("'" & gstrKaiCd & "' AS KAISYA_CD,  ")
+            sbSql.AppendLine(" " & CStr(enmDataFl.KonZan) & " AS DATA_KBN, ")
+            sbSql.AppendLine("R31.HIN_CD, ")
+            sbSql.AppendLine("R31.SUNPOU_1, ")
+            sbSql.AppendLine("R31.SUNPOU_2, ")
+            sbSql.AppendLine("R31.SUNPOU_3, ")
+            sbSql.AppendLine("R31.SUNPOU_4, ")
+            sbSql.AppendLine("SUM(R31.SUR) AS INSU, ")
+            sbSql.AppendLine("SUM(R31.JUR) AS JUR, ")
+            sbSql.AppendLine("SUM(R31.ZEIOFF) AS ZEIOFF ")
+            sbSql.AppendLine("FROM R31_SOUKO_HIN AS R31 ")
 
-            CL01.AppendLine("WHERE  ")
-            CL01.AppendLine("R31.INOUT_YMD>='" & gunyZAIKO_KAISI_YMD & "' AND ")
-            CL01.AppendLine("R31.INOUT_YMD<='" & g_strKikanTo & "' AND ")
-            CL01.AppendLine("R31.KAISYA_CD ='" & gstrKaiCd & "' ")
-            CL01.AppendLine("GROUP BY  ")
-            CL01.AppendLine("R31.HIN_CD,R31.SUNPOU_1,R31.SUNPOU_2,R31.SUNPOU_3,R31.SUNPOU_4 ")
+            sbSql.AppendLine("WHERE  ")
+            sbSql.AppendLine("R31.INOUT_YMD>='" & gunyZAIKO_KAISI_YMD & "' AND ")
+            sbSql.AppendLine("R31.INOUT_YMD<='" & g_strKikanTo & "' AND ")
+            sbSql.AppendLine("R31.KAISYA_CD ='" & gstrKaiCd & "' ")
+            sbSql.AppendLine("GROUP BY  ")
+            sbSql.AppendLine("R31.HIN_CD,R31.SUNPOU_1,R31.SUNPOU_2,R31.SUNPOU_3,R31.SUNPOU_4 ")
 
-            If gcnnMain.RunSql(CL01.ToString, 0) <> 0 Then
+            If gcnnMain.RunSql(sbSql.ToString, 0) <> 0 Then
                 PO_ErrMsg = "ワークの追加に失敗しいました（当月残高）"
                 Exit Try
             End If
@@ -503,53 +503,53 @@ Module MonthlyInventoryModule
     ''============================================================
     Private Function InsertM65_HIN_ZAIKO_TNK(ByRef PO_ErrMsg As String) As Integer
 
-        Dim CL01 As New System.Text.StringBuilder
+        Dim sbSql As New System.Text.StringBuilder
         Dim intRtn As Integer = -255
 
         Try
 
             PO_ErrMsg = ""
 
-            CL01.Length = 0
+            sbSql.Length = 0
 
-            CL01.AppendLine("INSERT INTO M65_HIN_ZAIKO_TNK ")
-            CL01.AppendLine("SELECT  ")
-            CL01.AppendLine("'" & gstrKaiCd & "' AS KAISYA_CD, ")
-            CL01.AppendLine("A.HIN_CD, ")
-            CL01.AppendLine("'" & m_SimeYM & "' AS ZAIKO_YM, ")
-            CL01.AppendLine("ROUND(ISNULL((ZEN_ZAN_KIN + UKEIRE_KIN) / NULLIF((ZEN_ZAN_SUR + UKEIRE_SUR),0),0)," & gKetaTANKA_SYOSU_CALC & ") AS SUR_ZAIKO_TANKA, ")
-            CL01.AppendLine("ROUND(ISNULL((ZEN_ZAN_KIN + UKEIRE_KIN) / NULLIF((ZEN_ZAN_JUR + UKEIRE_JUR),0),0)," & gKetaTANKA_SYOSU_CALC & ") AS JUR_ZAIKO_TANKA, ")
-            CL01.AppendLine("A.KON_ZAN_SUR, ")
-            CL01.AppendLine("A.KON_ZAN_JUR, ")
-            CL01.AppendLine("0 AS KON_ZAN_KIN, ")
-            CL01.AppendLine("GETDATE() AS TRK_YMD, ")
-            CL01.AppendLine("GETDATE() AS MNT_YMD, ")
-            CL01.AppendLine("'" & gstrInpMan & "' AS INPMAN, ")
-            CL01.AppendLine("1 AS CONTER ")
-            CL01.AppendLine("FROM ( ")
-            CL01.AppendLine("SELECT  ")
-            CL01.AppendLine("WK.HIN_CD, ")
-            CL01.AppendLine("SUM(WK.ZEN_ZAN_SUR) AS ZEN_ZAN_SUR, ")
-            CL01.AppendLine("SUM(WK.ZEN_ZAN_JUR) AS ZEN_ZAN_JUR, ")
-            CL01.AppendLine("SUM(WK.ZEN_ZAN_KIN) AS ZEN_ZAN_KIN, ")
-            CL01.AppendLine("SUM(WK.UKEIRE_SUR) AS UKEIRE_SUR, ")
-            CL01.AppendLine("SUM(WK.UKEIRE_JUR) AS UKEIRE_JUR, ")
-            CL01.AppendLine("SUM(WK.UKEIRE_KIN) AS UKEIRE_KIN, ")
-            CL01.AppendLine("SUM(WK.KON_ZAN_SUR) AS KON_ZAN_SUR, ")
-            CL01.AppendLine("SUM(WK.KON_ZAN_JUR) AS KON_ZAN_JUR, ")
-            CL01.AppendLine("SUM(WK.KON_ZAN_KIN) AS KON_ZAN_KIN ")
-            CL01.AppendLine("FROM  ")
-            CL01.AppendLine("WF10_ZAIKO_TNK AS WK ")
-            CL01.AppendLine("WHERE  ")
-            CL01.AppendLine("KAISYA_CD ='" & gstrKaiCd & "' ")
-            CL01.AppendLine("GROUP BY  ")
-            CL01.AppendLine("WK.HIN_CD ")
-            CL01.AppendLine(") AS A ")
-            CL01.AppendLine(" LEFT JOIN M52_HIN AS M52 ON  ")
-            CL01.AppendLine(" M52.HIN_CD = A.HIN_CD AND  ")
-            CL01.AppendLine(" M52.KAISYA_CD ='" & gstrKaiCd & "' ")
+            sbSql.AppendLine("INSERT INTO M65_HIN_ZAIKO_TNK ")
+            sbSql.AppendLine("SELECT  ")
+            sbSql.AppendLine("'" & gstrKaiCd & "' AS KAISYA_CD, ")
+            sbSql.AppendLine("A.HIN_CD, ")
+            sbSql.AppendLine("'" & m_SimeYM & "' AS ZAIKO_YM, ")
+            sbSql.AppendLine("ROUND(ISNULL((ZEN_ZAN_KIN + UKEIRE_KIN) / NULLIF((ZEN_ZAN_SUR + UKEIRE_SUR),0),0)," & gKetaTANKA_SYOSU_CALC & ") AS SUR_ZAIKO_TANKA, ")
+            sbSql.AppendLine("ROUND(ISNULL((ZEN_ZAN_KIN + UKEIRE_KIN) / NULLIF((ZEN_ZAN_JUR + UKEIRE_JUR),0),0)," & gKetaTANKA_SYOSU_CALC & ") AS JUR_ZAIKO_TANKA, ")
+            sbSql.AppendLine("A.KON_ZAN_SUR, ")
+            sbSql.AppendLine("A.KON_ZAN_JUR, ")
+            sbSql.AppendLine("0 AS KON_ZAN_KIN, ")
+            sbSql.AppendLine("GETDATE() AS TRK_YMD, ")
+            sbSql.AppendLine("GETDATE() AS MNT_YMD, ")
+            sbSql.AppendLine("'" & gstrInpMan & "' AS INPMAN, ")
+            sbSql.AppendLine("1 AS CONTER ")
+            sbSql.AppendLine("FROM ( ")
+            sbSql.AppendLine("SELECT  ")
+            sbSql.AppendLine("WK.HIN_CD, ")
+            sbSql.AppendLine("SUM(WK.ZEN_ZAN_SUR) AS ZEN_ZAN_SUR, ")
+            sbSql.AppendLine("SUM(WK.ZEN_ZAN_JUR) AS ZEN_ZAN_JUR, ")
+            sbSql.AppendLine("SUM(WK.ZEN_ZAN_KIN) AS ZEN_ZAN_KIN, ")
+            sbSql.AppendLine("SUM(WK.UKEIRE_SUR) AS UKEIRE_SUR, ")
+            sbSql.AppendLine("SUM(WK.UKEIRE_JUR) AS UKEIRE_JUR, ")
+            sbSql.AppendLine("SUM(WK.UKEIRE_KIN) AS UKEIRE_KIN, ")
+            sbSql.AppendLine("SUM(WK.KON_ZAN_SUR) AS KON_ZAN_SUR, ")
+            sbSql.AppendLine("SUM(WK.KON_ZAN_JUR) AS KON_ZAN_JUR, ")
+            sbSql.AppendLine("SUM(WK.KON_ZAN_KIN) AS KON_ZAN_KIN ")
+            sbSql.AppendLine("FROM  ")
+            sbSql.AppendLine("WF10_ZAIKO_TNK AS WK ")
+            sbSql.AppendLine("WHERE  ")
+            sbSql.AppendLine("KAISYA_CD ='" & gstrKaiCd & "' ")
+            sbSql.AppendLine("GROUP BY  ")
+            sbSql.AppendLine("WK.HIN_CD ")
+            sbSql.AppendLine(") AS A ")
+            sbSql.AppendLine(" LEFT JOIN M52_HIN AS M52 ON  ")
+            sbSql.AppendLine(" M52.HIN_CD = A.HIN_CD AND  ")
+            sbSql.AppendLine(" M52.KAISYA_CD ='" & gstrKaiCd & "' ")
 
-            If gcnnMain.RunSql(CL01.ToString, 0) <> 0 Then
+            If gcnnMain.RunSql(sbSql.ToString, 0) <> 0 Then
                 PO_ErrMsg = "在庫テーブルの作成に失敗しました"
                 Exit Try
             End If
@@ -578,7 +578,7 @@ Module MonthlyInventoryModule
     ''============================================================
     Private Function UpdateM65_HIN_ZAIKO_TNK_KIN(ByVal PI_SimeYM As String, ByRef PO_ErrMsg As String) As Integer
 
-        Dim CL01 As New System.Text.StringBuilder
+        Dim sbSql As New System.Text.StringBuilder
         Dim intRtn As Integer = -255
 
         Try
@@ -587,50 +587,50 @@ Module MonthlyInventoryModule
             '----------------------------------------------------------------------------
             '残高金額を求める
             '----------------------------------------------------------------------------
-            CL01.Length = 0
-            CL01.AppendLine("UPDATE M65_HIN_ZAIKO_TNK 　")
-            CL01.AppendLine("SET ZAIKO_KIN =ISNULL(S1.ZAIKO_KIN,0)　")
-            CL01.AppendLine("FROM 　")
-            CL01.AppendLine("M65_HIN_ZAIKO_TNK AS M65 　")
-            CL01.AppendLine("LEFT JOIN (　")
-            CL01.AppendLine("SELECT 　")
-            CL01.AppendLine("A.HIN_CD, 　")
-            CL01.AppendLine("SUM(ZAIKO_KIN) AS ZAIKO_KIN 　")
-            CL01.AppendLine("FROM( 　")
-            CL01.AppendLine("SELECT 　")
-            CL01.AppendLine("WK.HIN_CD,　")
+            sbSql.Length = 0
+            sbSql.AppendLine("UPDATE M65_HIN_ZAIKO_TNK 　")
+            sbSql.AppendLine("SET ZAIKO_KIN =ISNULL(S1.ZAIKO_KIN,0)　")
+            sbSql.AppendLine("FROM 　")
+            sbSql.AppendLine("M65_HIN_ZAIKO_TNK AS M65 　")
+            sbSql.AppendLine("LEFT JOIN (　")
+            sbSql.AppendLine("SELECT 　")
+            sbSql.AppendLine("A.HIN_CD, 　")
+            sbSql.AppendLine("SUM(ZAIKO_KIN) AS ZAIKO_KIN 　")
+            sbSql.AppendLine("FROM( 　")
+            sbSql.AppendLine("SELECT 　")
+            sbSql.AppendLine("WK.HIN_CD,　")
             ''商品マスタ.数量・重量管理区分 =数量の場合（0）、次の式により在庫金額を算出する
             '' ROUND(在庫合計数量*在庫単価,0)
             ''商品マスタ.数量・重量管理区分 =重量の場合（1）、次の式により在庫金額を算出する
             '' ROUND(在庫合計重量*在庫単価,0)
-            CL01.AppendLine("CASE M52.SUR_KANRI_KBN WHEN 0 THEN　")
-            CL01.AppendLine("ROUND(WK.KON_ZAN_SUR * M65.SUR_ZAIKO_TANKA,0)　")
-            CL01.AppendLine("ELSE　")
-            CL01.AppendLine("ROUND(WK.KON_ZAN_JUR * M65.JUR_ZAIKO_TANKA,0)　")
-            CL01.AppendLine("END AS ZAIKO_KIN　")
-            CL01.AppendLine("FROM WF10_ZAIKO_TNK AS WK　")
-            CL01.AppendLine("INNER JOIN M65_HIN_ZAIKO_TNK AS M65 ON　")
-            CL01.AppendLine("M65.HIN_CD = WK.HIN_CD AND　")
-            CL01.AppendLine("M65.ZAIKO_YM ='" & PI_SimeYM & "' AND　")
-            CL01.AppendLine("M65.KAISYA_CD ='" & gstrKaiCd & "' 　")
-            CL01.AppendLine("LEFT JOIN M52_HIN AS M52 ON　")
-            CL01.AppendLine("M52.HIN_CD = WK.HIN_CD AND 　")
-            CL01.AppendLine("M52.KAISYA_CD ='" & gstrKaiCd & "'　")
-            CL01.AppendLine("WHERE 　")
-            CL01.AppendLine("WK.DATA_KBN= " & enmDataFl.KonZan & " AND　")
-            CL01.AppendLine("WK.KAISYA_CD ='" & gstrKaiCd & "'　")
+            sbSql.AppendLine("CASE M52.SUR_KANRI_KBN WHEN 0 THEN　")
+            sbSql.AppendLine("ROUND(WK.KON_ZAN_SUR * M65.SUR_ZAIKO_TANKA,0)　")
+            sbSql.AppendLine("ELSE　")
+            sbSql.AppendLine("ROUND(WK.KON_ZAN_JUR * M65.JUR_ZAIKO_TANKA,0)　")
+            sbSql.AppendLine("END AS ZAIKO_KIN　")
+            sbSql.AppendLine("FROM WF10_ZAIKO_TNK AS WK　")
+            sbSql.AppendLine("INNER JOIN M65_HIN_ZAIKO_TNK AS M65 ON　")
+            sbSql.AppendLine("M65.HIN_CD = WK.HIN_CD AND　")
+            sbSql.AppendLine("M65.ZAIKO_YM ='" & PI_SimeYM & "' AND　")
+            sbSql.AppendLine("M65.KAISYA_CD ='" & gstrKaiCd & "' 　")
+            sbSql.AppendLine("LEFT JOIN M52_HIN AS M52 ON　")
+            sbSql.AppendLine("M52.HIN_CD = WK.HIN_CD AND 　")
+            sbSql.AppendLine("M52.KAISYA_CD ='" & gstrKaiCd & "'　")
+            sbSql.AppendLine("WHERE 　")
+            sbSql.AppendLine("WK.DATA_KBN= " & enmDataFl.KonZan & " AND　")
+            sbSql.AppendLine("WK.KAISYA_CD ='" & gstrKaiCd & "'　")
 
-            CL01.AppendLine(") AS A 　")
-            CL01.AppendLine("GROUP BY A.HIN_CD 　")
-            CL01.AppendLine(") AS S1 ON 　")
-            CL01.AppendLine("S1.HIN_CD = M65.HIN_CD AND 　")
-            CL01.AppendLine("M65.ZAIKO_YM ='" & PI_SimeYM & "' AND 　")
-            CL01.AppendLine("M65.KAISYA_CD ='" & gstrKaiCd & "'　")
-            CL01.AppendLine("WHERE 　")
-            CL01.AppendLine("M65.ZAIKO_YM ='" & PI_SimeYM & "' AND 　")
-            CL01.AppendLine("M65.KAISYA_CD ='" & gstrKaiCd & "'　")
+            sbSql.AppendLine(") AS A 　")
+            sbSql.AppendLine("GROUP BY A.HIN_CD 　")
+            sbSql.AppendLine(") AS S1 ON 　")
+            sbSql.AppendLine("S1.HIN_CD = M65.HIN_CD AND 　")
+            sbSql.AppendLine("M65.ZAIKO_YM ='" & PI_SimeYM & "' AND 　")
+            sbSql.AppendLine("M65.KAISYA_CD ='" & gstrKaiCd & "'　")
+            sbSql.AppendLine("WHERE 　")
+            sbSql.AppendLine("M65.ZAIKO_YM ='" & PI_SimeYM & "' AND 　")
+            sbSql.AppendLine("M65.KAISYA_CD ='" & gstrKaiCd & "'　")
 
-            If gcnnMain.RunSql(CL01.ToString, 0) <> 0 Then
+            If gcnnMain.RunSql(sbSql.ToString, 0) <> 0 Then
                 PO_ErrMsg = "在庫テーブルの更新に失敗しました（在庫金額）"
                 Exit Try
             End If
