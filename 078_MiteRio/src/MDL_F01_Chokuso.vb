@@ -272,7 +272,7 @@ Module MDL_F01_Chokuso
         Dim rtnSub As Integer
         Dim rtn As Integer = Com01Def.C_ERR
         Dim chkString As String()
-        Dim Im As String = ""
+        Dim strItemName As String = ""
 
         ' Under Shift_JIS a half-width character is one byte and a full-width one is two, so the
         ' byte count equals Length only for an all-single-byte value. "AB1" gives 3 bytes and
@@ -334,22 +334,22 @@ Module MDL_F01_Chokuso
 
                     '直送先コード(KEY)
                     Case MyId.CHOKUSO_CD
-                        Im = "直送先ｺｰﾄﾞ (" & CStr(i + 1) & "列目) "
+                        strItemName = "直送先ｺｰﾄﾞ (" & CStr(i + 1) & "列目) "
 
                         If StrVal = "" Then
-                            PO_ErrMsg = Im & "が指定されていません"
+                            PO_ErrMsg = strItemName & "が指定されていません"
                             Exit Try
                         End If
 
                         '全角文字チェック
                         If objSJis.GetByteCount(StrVal) <> StrVal.Length Then
-                            PO_ErrMsg = Im & "に全角文字が入っています"
+                            PO_ErrMsg = strItemName & "に全角文字が入っています"
                             Exit Try
                         End If
 
                         '禁則ワードチェック　
                         If StrVal.IndexOf("'") >= 0 Then
-                            PO_ErrMsg = Im & "に半角の「'(ｼﾝｸﾞﾙｸｫｰﾃｰｼｮﾝ）」が入っています     値 = " & StrVal
+                            PO_ErrMsg = strItemName & "に半角の「'(ｼﾝｸﾞﾙｸｫｰﾃｰｼｮﾝ）」が入っています     値 = " & StrVal
                             Exit Try
                         End If
                         If StrVal.IndexOf("*") >= 0 Or _
@@ -382,19 +382,19 @@ Module MDL_F01_Chokuso
                             Dim Kinsi As String = vbCrLf _
                                                     & "* / ! # & ? @  () <> [] 「」{} 【】| ~ ` ^ _ = : ; " & vbCrLf _
                                                     & "値 = " & StrVal
-                            PO_ErrMsg = Im & "に下記いずれかの使用禁止記号が入っています" & Kinsi
+                            PO_ErrMsg = strItemName & "に下記いずれかの使用禁止記号が入っています" & Kinsi
                             Exit Try
                         End If
 
                         'a～z、A～Z、0～9、および+ - $ % \ , .チェック
                         If Not Com06_IsCdVal(StrVal) Then
-                            PO_ErrMsg = Im & "に a～z、A～Z、0～9および、半角記号（+ - $ % \ , .）以外の文字が入っています     値 = " & StrVal
+                            PO_ErrMsg = strItemName & "に a～z、A～Z、0～9および、半角記号（+ - $ % \ , .）以外の文字が入っています     値 = " & StrVal
                             Exit Try
                         End If
 
                         'データ長チェック
                         If StrVal.Length > MstDef.LEN_CHOKUSO_CD Then
-                            PO_ErrMsg = Im & "が" & MstDef.LEN_CHOKUSO_CD & "ﾊﾞｲﾄを超えています"
+                            PO_ErrMsg = strItemName & "が" & MstDef.LEN_CHOKUSO_CD & "ﾊﾞｲﾄを超えています"
                             Exit Try
                         End If
 
@@ -433,10 +433,10 @@ Module MDL_F01_Chokuso
 
                     Case MyId.CHOKUSO_NM1  '直送先名１
 
-                        Im = "直送先名１  (" & CStr(i + 1) & "列目) "
+                        strItemName = "直送先名１  (" & CStr(i + 1) & "列目) "
 
                         If StrVal = "" Then
-                            PO_ErrMsg = "インポート項目に指定する場合、" & Im & "は必ず値を指定してください"
+                            PO_ErrMsg = "インポート項目に指定する場合、" & strItemName & "は必ず値を指定してください"
                             Exit Try
                         End If
 
@@ -466,10 +466,10 @@ Module MDL_F01_Chokuso
 
                     Case MyId.CHOKUSO_RM  '直送先略名
 
-                        Im = "直送先略名  (" & CStr(i + 1) & "列目) "
+                        strItemName = "直送先略名  (" & CStr(i + 1) & "列目) "
 
                         If StrVal = "" Then
-                            PO_ErrMsg = "インポート項目に指定する場合、" & Im & "は必ず値を指定してください"
+                            PO_ErrMsg = "インポート項目に指定する場合、" & strItemName & "は必ず値を指定してください"
                             Exit Try
                         End If
 
