@@ -278,7 +278,7 @@ Partial Public Class CLS_D61_Prd
             ' rolled back here.
             If PI_CanCommit Then
                 'トランザクション開始
-                If Me.m_Com01.BeginTrans() <> 0 Then
+                If Me.m_Com01.BeginTrans() <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 Else
