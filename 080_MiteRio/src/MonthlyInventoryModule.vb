@@ -55,7 +55,7 @@ Module MonthlyInventoryModule
             sbSql.Length = 0
             sbSql.AppendLine("DELETE FROM WF10_ZAIKO_TNK WHERE KAISYA_CD ='" & gstrKaiCd & "' ")
 
-            If gcnnMain.RunSql(sbSql.ToString, 0) <> 0 Then
+            If gcnnMain.RunSql(sbSql.ToString, 0) <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "ワークの削除に失敗しました"
                 Exit Try
             End If
@@ -63,7 +63,7 @@ Module MonthlyInventoryModule
             '----------------------------------------------------------------------------
             '初期化
             '----------------------------------------------------------------------------
-            If gcnnMain.BeginTrans <> 0 Then
+            If gcnnMain.BeginTrans <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Try
             End If
@@ -72,7 +72,7 @@ Module MonthlyInventoryModule
             '在庫テーブルの削除
             sbSql.Length = 0
             sbSql.AppendLine("DELETE FROM M65_HIN_ZAIKO_TNK WHERE KAISYA_CD ='" & gstrKaiCd & "' AND ZAIKO_YM ='" & PI_SimeYM & "' ")
-            If gcnnMain.RunSql(sbSql.ToString, 0) <> 0 Then
+            If gcnnMain.RunSql(sbSql.ToString, 0) <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "在庫テーブルの削除に失敗しました"
                 Exit Try
             End If
@@ -208,7 +208,7 @@ Module MonthlyInventoryModule
             sbSql.AppendLine(" GROUP BY 　")
             sbSql.AppendLine(" R31.HIN_CD　")
 
-            If gcnnMain.RunSql(sbSql.ToString, 0) <> 0 Then
+            If gcnnMain.RunSql(sbSql.ToString, 0) <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "ワークの追加に失敗しいました（前月在庫）"
                 Exit Try
             End If
@@ -267,7 +267,7 @@ Module MonthlyInventoryModule
             sbSql.AppendLine(" M63.ZAIKO_YM='" & PI_LastMonth & "' AND　")
             sbSql.AppendLine(" M63.KAISYA_CD='" & gstrKaiCd & "'　")
 
-            If gcnnMain.RunSql(sbSql.ToString, 0) <> 0 Then
+            If gcnnMain.RunSql(sbSql.ToString, 0) <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "ワークの追加に失敗しいました（前月在庫）"
                 Exit Try
             End If
@@ -405,7 +405,7 @@ Module MonthlyInventoryModule
             sbSql.AppendLine(" GROUP BY ")
             sbSql.AppendLine(" A.HIN_CD,A.SUNPOU_1,A.SUNPOU_2,A.SUNPOU_3,A.SUNPOU_4 ")
 
-            If gcnnMain.RunSql(sbSql.ToString, 0) <> 0 Then
+            If gcnnMain.RunSql(sbSql.ToString, 0) <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "ワークの追加に失敗しいました（当月受入）"
                 Exit Try
             End If
@@ -473,7 +473,7 @@ Module MonthlyInventoryModule
             sbSql.AppendLine("GROUP BY  ")
             sbSql.AppendLine("R31.HIN_CD,R31.SUNPOU_1,R31.SUNPOU_2,R31.SUNPOU_3,R31.SUNPOU_4 ")
 
-            If gcnnMain.RunSql(sbSql.ToString, 0) <> 0 Then
+            If gcnnMain.RunSql(sbSql.ToString, 0) <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "ワークの追加に失敗しいました（当月残高）"
                 Exit Try
             End If
@@ -549,7 +549,7 @@ Module MonthlyInventoryModule
             sbSql.AppendLine(" M52.HIN_CD = A.HIN_CD AND  ")
             sbSql.AppendLine(" M52.KAISYA_CD ='" & gstrKaiCd & "' ")
 
-            If gcnnMain.RunSql(sbSql.ToString, 0) <> 0 Then
+            If gcnnMain.RunSql(sbSql.ToString, 0) <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "在庫テーブルの作成に失敗しました"
                 Exit Try
             End If
@@ -630,7 +630,7 @@ Module MonthlyInventoryModule
             sbSql.AppendLine("M65.ZAIKO_YM ='" & PI_SimeYM & "' AND 　")
             sbSql.AppendLine("M65.KAISYA_CD ='" & gstrKaiCd & "'　")
 
-            If gcnnMain.RunSql(sbSql.ToString, 0) <> 0 Then
+            If gcnnMain.RunSql(sbSql.ToString, 0) <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "在庫テーブルの更新に失敗しました（在庫金額）"
                 Exit Try
             End If
