@@ -79,7 +79,7 @@ Partial Public Class CLS_D61_Prd
 			If PI_CanCommit Then
 				' With PI_CanCommit False the caller owns the transaction. This method neither
 				' commits nor rolls back, and on error the caller must roll back.
-				If (Me.m_Com01.BeginTrans() <> 0) Then
+				If (Me.m_Com01.BeginTrans() <> Com01Def.Com01Err.Ok) Then
 					PO_ErrMsg = "トランザクションの開始に失敗しました。"
 					Exit Try
 				End If
@@ -338,7 +338,7 @@ Partial Public Class CLS_D61_Prd
 			'   トランザクションスタート
 			'+++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++
 			If PI_CanCommit Then
-				If (Me.m_Com01.BeginTrans() <> 0) Then
+				If (Me.m_Com01.BeginTrans() <> Com01Def.Com01Err.Ok) Then
 					PO_ErrMsg = "トランザクションの開始に失敗しました。"
 					Exit Try
 				End If
@@ -623,7 +623,7 @@ Partial Public Class CLS_D61_Prd
 			'   トランザクションスタート
 			'+++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++
 			If PI_CanCommit Then
-				If (Me.m_Com01.BeginTrans() <> 0) Then
+				If (Me.m_Com01.BeginTrans() <> Com01Def.Com01Err.Ok) Then
 					PO_ErrMsg = "トランザクションの開始に失敗しました。"
 					Exit Try
 				End If
@@ -773,7 +773,7 @@ Partial Public Class CLS_D61_Prd
 			'   トランザクションスタート
 			'+++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++
 			If PI_CanCommit Then
-				If (Me.m_Com01.BeginTrans() <> 0) Then
+				If (Me.m_Com01.BeginTrans() <> Com01Def.Com01Err.Ok) Then
 					PO_ErrMsg = "トランザクションの開始に失敗しました。"
 					Exit Try
 				End If
