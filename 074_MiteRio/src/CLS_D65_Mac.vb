@@ -44,7 +44,7 @@ Partial Public Class CLS_D65_Mac
 
         Dim strsql As String
         Dim intRtn As Integer = -255
-        Dim sysErrMsg As Com01Def.Com01Err '処理結果
+        Dim ComErrCd As Com01Def.Com01Err '処理結果
 
         Dim MacdDs As DataSet = Nothing
         Dim zaiDs As DataSet = Nothing
@@ -66,10 +66,10 @@ Partial Public Class CLS_D65_Mac
             '生鉄ヘッダ＆明細取得
             strsql = MakeSqlRead(PI_GetHdOnly)
             MacdDs = New DataSet()
-            sysErrMsg = _sqlExecutor.ExecuteAdapter(strsql, MacdDs, "")
-            If sysErrMsg = Com01Def.Com01Err.Inv Then
+            ComErrCd = _sqlExecutor.ExecuteAdapter(strsql, MacdDs, "")
+            If ComErrCd = Com01Def.Com01Err.Inv Then
                 Return 15
-            ElseIf sysErrMsg <> Com01Def.Com01Err.Ok Then
+            ElseIf ComErrCd <> Com01Def.Com01Err.Ok Then
                 '読込み・拡張子不正以外のエラー
                 PO_ErrMsg = "加工データの読み込みに失敗しました。"
                 Return intRtn
@@ -94,8 +94,8 @@ Partial Public Class CLS_D65_Mac
             '材料取得
             strsql = MakeSqlRead_Zai(PI_DataNo)
             zaiDs = New DataSet()
-            sysErrMsg = _sqlExecutor.ExecuteAdapter(strsql, zaiDs, "")
-            Select Case sysErrMsg
+            ComErrCd = _sqlExecutor.ExecuteAdapter(strsql, zaiDs, "")
+            Select Case ComErrCd
                 Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv '正常終了、データなし
                     With zaiDs.Tables(0)
                         Dim dRow As DataRow
@@ -112,8 +112,8 @@ Partial Public Class CLS_D65_Mac
             'Ｌ・転記数の取得
             strsql = MakeSqlRead_LotRelayCnt(PI_DataNo)
             lotRelayDs = New DataSet()
-            sysErrMsg = _sqlExecutor.ExecuteAdapter(strsql, lotRelayDs, "")
-            Select Case sysErrMsg
+            ComErrCd = _sqlExecutor.ExecuteAdapter(strsql, lotRelayDs, "")
+            Select Case ComErrCd
                 Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv '正常終了、データなし
                     With lotRelayDs.Tables(0)
                         For Bd_inti As Integer = 0 To PO_Struct.DetailLines.Count - 1
@@ -192,7 +192,7 @@ Partial Public Class CLS_D65_Mac
 
         Dim strsql As String
         Dim intRtn As Integer = -255
-        Dim sysErrMsg As Com01Def.Com01Err '処理結果
+        Dim ComErrCd As Com01Def.Com01Err '処理結果
 
         Dim MacDs As DataSet = Nothing
 
@@ -212,11 +212,11 @@ Partial Public Class CLS_D65_Mac
             'データ取得
             strsql = MakeSqlRead(PI_GetHdOnly)
             MacDs = New DataSet()
-            sysErrMsg = _sqlExecutor.ExecuteAdapter(strsql, MacDs, "")
+            ComErrCd = _sqlExecutor.ExecuteAdapter(strsql, MacDs, "")
 
-            If sysErrMsg = Com01Def.Com01Err.Inv Then
+            If ComErrCd = Com01Def.Com01Err.Inv Then
                 Return 15
-            ElseIf sysErrMsg <> Com01Def.Com01Err.Ok Then
+            ElseIf ComErrCd <> Com01Def.Com01Err.Ok Then
                 '読込み・拡張子不正以外のエラー
                 PO_ErrMsg = "加工データの読み込みに失敗しました。"
                 Return intRtn
