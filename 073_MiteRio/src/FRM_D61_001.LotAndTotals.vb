@@ -419,7 +419,7 @@ Partial Public Class FRM_D61_001
     ''' </summary>
     Private Sub AutoCalc_Insu(ByVal PI_PrdSur As Decimal, ByVal PI_KouseiSur As Decimal, ByRef PO_Sur As Decimal)
         Dim wErrMsg As String = ""
-        Dim wblnOeverFlow As Boolean = False   'False:オーバフローしていない / True:オーバーフローした
+        Dim wblnOverFlow As Boolean = False   'False:オーバフローしていない / True:オーバーフローした
         Dim wSur As Decimal = 0
 
         Try
@@ -430,13 +430,13 @@ Partial Public Class FRM_D61_001
             If -9999999 <= wSur AndAlso wSur <= 9999999 Then
                 'スルー
             Else
-                wblnOeverFlow = True
+                wblnOverFlow = True
             End If
             'COMMENT : *只今所要数表示あり(OK)
             Exit Try
         Catch ex As OverflowException
             'COMMENT : *只今所要数表示あり(OverflowException)
-            wblnOeverFlow = True
+            wblnOverFlow = True
             ' Decimal multiplication that exceeds its range throws here and is treated like an
             ' out-of-range result.
             Exit Try
@@ -448,7 +448,7 @@ Partial Public Class FRM_D61_001
             Exit Try
         Finally
             ' Overflow replaces any other message, so at most one box is shown.
-            If wblnOeverFlow Then
+            If wblnOverFlow Then
                 wSur = 0
                 wErrMsg = "所要数量の自動計算でオーバーフローしました。" & vbCrLf & _
                           "生産数量、構成数量を再入力して下さい。"
