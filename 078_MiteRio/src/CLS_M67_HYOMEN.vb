@@ -178,8 +178,8 @@ Public Class CLS_M67_HYOMEN
         Catch ex As Exception
             ' Frame 0 is this method, so the message names the class and method where the
             ' exception was caught.
-            Dim currMthod As Reflection.MethodBase = (New System.Diagnostics.StackTrace).GetFrame(0).GetMethod()
-            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & currMthod.ReflectedType.ToString() & vbCrLf & currMthod.Name
+            Dim currMethod As Reflection.MethodBase = (New System.Diagnostics.StackTrace).GetFrame(0).GetMethod()
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & currMethod.ReflectedType.ToString() & vbCrLf & currMethod.Name
 
         Finally
             ' On the normal path ds is already Nothing, so this only disposes after an exception
@@ -276,8 +276,8 @@ Public Class CLS_M67_HYOMEN
             GetHyoumen = 0
 
         Catch ex As Exception
-            Dim currMthod As Reflection.MethodBase = (New System.Diagnostics.StackTrace).GetFrame(0).GetMethod()
-            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & currMthod.ReflectedType.ToString() & vbCrLf & currMthod.Name
+            Dim currMethod As Reflection.MethodBase = (New System.Diagnostics.StackTrace).GetFrame(0).GetMethod()
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & currMethod.ReflectedType.ToString() & vbCrLf & currMethod.Name
 
         End Try
 
@@ -394,8 +394,8 @@ Public Class CLS_M67_HYOMEN
             GetOneHyoumen = 0
 
         Catch ex As Exception
-            Dim currMthod As Reflection.MethodBase = (New System.Diagnostics.StackTrace).GetFrame(0).GetMethod()
-            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & currMthod.ReflectedType.ToString() & vbCrLf & currMthod.Name
+            Dim currMethod As Reflection.MethodBase = (New System.Diagnostics.StackTrace).GetFrame(0).GetMethod()
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & currMethod.ReflectedType.ToString() & vbCrLf & currMethod.Name
 
         Finally
             Try
@@ -515,8 +515,8 @@ Public Class CLS_M67_HYOMEN
             FncInsert = 0
 
         Catch ex As Exception
-            Dim currMthod As Reflection.MethodBase = (New System.Diagnostics.StackTrace).GetFrame(0).GetMethod()
-            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & currMthod.ReflectedType.ToString() & vbCrLf & currMthod.Name
+            Dim currMethod As Reflection.MethodBase = (New System.Diagnostics.StackTrace).GetFrame(0).GetMethod()
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & currMethod.ReflectedType.ToString() & vbCrLf & currMethod.Name
 
         Finally
             ' Rolls back only a transaction this call began. A failure or an exception leaves the
@@ -623,8 +623,8 @@ Public Class CLS_M67_HYOMEN
             FncUpdate = 0
 
         Catch ex As Exception
-            Dim currMthod As Reflection.MethodBase = (New System.Diagnostics.StackTrace).GetFrame(0).GetMethod()
-            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & currMthod.ReflectedType.ToString() & vbCrLf & currMthod.Name
+            Dim currMethod As Reflection.MethodBase = (New System.Diagnostics.StackTrace).GetFrame(0).GetMethod()
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & currMethod.ReflectedType.ToString() & vbCrLf & currMethod.Name
 
         Finally
             If FncUpdate <> 0 And PI_CanCommit = True And boolBegin = True Then
@@ -718,8 +718,8 @@ Public Class CLS_M67_HYOMEN
             iRtn = 0
 
         Catch ex As Exception
-            Dim currMthod As Reflection.MethodBase = (New System.Diagnostics.StackTrace).GetFrame(0).GetMethod()
-            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & currMthod.ReflectedType.ToString() & vbCrLf & currMthod.Name
+            Dim currMethod As Reflection.MethodBase = (New System.Diagnostics.StackTrace).GetFrame(0).GetMethod()
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & currMethod.ReflectedType.ToString() & vbCrLf & currMethod.Name
 
         Finally
             If iRtn <> 0 And PI_CanCommit = True And boolBegin = True Then
@@ -809,8 +809,8 @@ Public Class CLS_M67_HYOMEN
             FncLockMyRec = 0
 
         Catch ex As Exception
-            Dim currMthod As Reflection.MethodBase = (New System.Diagnostics.StackTrace).GetFrame(0).GetMethod()
-            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & currMthod.ReflectedType.ToString() & vbCrLf & currMthod.Name
+            Dim currMethod As Reflection.MethodBase = (New System.Diagnostics.StackTrace).GetFrame(0).GetMethod()
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & currMethod.ReflectedType.ToString() & vbCrLf & currMethod.Name
 
         Finally
             Try
@@ -893,8 +893,8 @@ Public Class CLS_M67_HYOMEN
             FncDeleteCheck = 0
 
         Catch ex As Exception
-            Dim currMthod As Reflection.MethodBase = (New System.Diagnostics.StackTrace).GetFrame(0).GetMethod()
-            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & currMthod.ReflectedType.ToString() & vbCrLf & currMthod.Name
+            Dim currMethod As Reflection.MethodBase = (New System.Diagnostics.StackTrace).GetFrame(0).GetMethod()
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & currMethod.ReflectedType.ToString() & vbCrLf & currMethod.Name
 
         End Try
 
