@@ -86,7 +86,7 @@ Partial Public Class CLS_D65_Mac
                 End If
                 '(加工データ分類)
                 '(加工データマテ)
-                lngRet = Insert_DR66_KAKOU_ZI_LOG_LOG_All(PI_HdStruct.KAISYA_CD, _
+                lngRet = Insert_DR66_KAKOU_ZI_LOG_All(PI_HdStruct.KAISYA_CD, _
                                                           PI_HdStruct.DATA_NO, _
                                                           genmLogKbn.Delete, _
                                                           PI_MntYmd, _

@@ -420,7 +420,7 @@ Partial Public Class CLS_D65_Mac
     ''' <param name="PO_ErrMsg">エラーメッセージ</param>
     ''' <returns>0:正常 0以外:異常</returns>
     ''' <remarks></remarks>
-    Public Function Insert_DR66_KAKOU_ZI_LOG_LOG_All(ByVal PI_KaisyaCd As String,
+    Public Function Insert_DR66_KAKOU_ZI_LOG_All(ByVal PI_KaisyaCd As String,
                                                      ByVal PI_DataNo As Integer,
                                                      ByVal PI_LogKbn As FKDef.genmLogKbn,
                                                      ByVal PI_MntYmd As String,

@@ -343,7 +343,7 @@ Partial Public Class CLS_D65_Mac
                                          FKDef.genmLogKbn.Insert, PI_MntYmd, PO_ErrMsg) <> 0 Then
                     Exit Try
                 End If
-                If Insert_DR66_KAKOU_ZI_LOG_LOG_All(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, _
+                If Insert_DR66_KAKOU_ZI_LOG_All(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, _
                                                 FKDef.genmLogKbn.Insert, PI_MntYmd, PO_ErrMsg) <> 0 Then
                     Exit Try
                 End If
@@ -612,7 +612,7 @@ Partial Public Class CLS_D65_Mac
                     If RtnCd <> 0 Then
                         Exit Try  'エラー
                     End If
-                    RtnCd = Insert_DR66_KAKOU_ZI_LOG_LOG_All(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, _
+                    RtnCd = Insert_DR66_KAKOU_ZI_LOG_All(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, _
                                                              FKDef.genmLogKbn.Update, PI_MntYmd, PO_ErrMsg)
                     If RtnCd <> 0 Then
                         Exit Try  'エラー

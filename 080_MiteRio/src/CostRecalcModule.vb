@@ -367,7 +367,7 @@ Partial Module CostRecalcModule
                         Exit Try
                     End If
 
-                    iRet = m_clsMac.Insert_DR66_KAKOU_ZI_LOG_LOG_All(gstrKaiCd, _
+                    iRet = m_clsMac.Insert_DR66_KAKOU_ZI_LOG_All(gstrKaiCd, _
                                                             m_UpdMacZaiDataNo(i), _
                                                             genmLogKbn.Update, _
                                                             strLogDate, _
