@@ -154,7 +154,7 @@ Partial Public Class CLS_D65_Mac
     '　　　：I/O  PO_ErrMsg     ：エラーメッセージ
     '　戻値：INTEGER  0=正常、0以外=異常
     '-------------------------------------------------------------------------------
-    Public Function Update_D66_KAKOU_ZAI(ByVal PI_KaisyaCd As String, _
+    Public Function Update_D66_KAKOU_ZI(ByVal PI_KaisyaCd As String, _
                                          ByVal PI_DataNo As Integer, _
                                          ByRef PI_ZaiStruct As gtypMacZai, _
                                          ByVal PI_MntYmd As String, _
@@ -164,7 +164,7 @@ Partial Public Class CLS_D65_Mac
         ' Updates one material line found by KAISYA_CD, DATA_NO and MEI_SEQ. The key columns
         ' themselves are never changed, while every other column is overwritten from the
         ' structure.
-        Update_D66_KAKOU_ZAI = -255
+        Update_D66_KAKOU_ZI = -255
 
         Dim WW_sql As New StringBuilder
         Dim ret As Com01Def.Com01Err
@@ -238,7 +238,7 @@ Partial Public Class CLS_D65_Mac
                     Exit Function
             End Select
 
-            Update_D66_KAKOU_ZAI = 0
+            Update_D66_KAKOU_ZI = 0
 
         Catch ex As Exception
             ' Frame 0 is this method, so the text ends with this class name and method name.

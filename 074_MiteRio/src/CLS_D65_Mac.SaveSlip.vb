@@ -486,7 +486,7 @@ Partial Public Class CLS_D65_Mac
                         End If
 
                     Case EditAction.Update2
-                        RtnCd = Update_D66_KAKOU_ZAI(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, _
+                        RtnCd = Update_D66_KAKOU_ZI(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, _
                                          ZaiData, PI_MntYmd, PO_ErrMsg)
                         If RtnCd <> 0 Then
                             Exit Try  'エラー
