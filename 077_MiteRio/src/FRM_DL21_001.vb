@@ -1189,7 +1189,7 @@ Public Class FRM_DL21_001
 
         Dim DecKin As Decimal = 0       '' 金額
         Dim DecZeiOff As Decimal = 0    '' 税抜金額
-        Dim DecIjou As Decimal = 0      ''　一括税額の合計
+        Dim DecIkkatuZei As Decimal = 0      ''　一括税額の合計
         Dim intInsu As Decimal = 0      ''　員数
         Dim decJur As Decimal = 0       ''　重量
         Dim intLineCnt As Integer = 0
@@ -1222,7 +1222,7 @@ Public Class FRM_DL21_001
                         DecKin = DecKin + (CDec(dr.Item("KIN")) + CDec(dr.Item("IKKATUZEI")))
                     End If
                     DecZeiOff = DecZeiOff + CDec(dr.Item("ZEIOFF"))
-                    DecIjou = DecIjou + CDec(dr.Item("IKKATUZEI"))
+                    DecIkkatuZei = DecIkkatuZei + CDec(dr.Item("IKKATUZEI"))
 
                     ' Rows with these transaction codes still count toward the amounts above. They
                     ' are left out only of the quantity and weight totals.
@@ -1245,7 +1245,7 @@ Public Class FRM_DL21_001
                     ''**合計金額鑑
                     .Cell("**合計金額鑑", 0, 0).Attr.Format = "#,##0"
                     .Cell("**合計金額鑑", 0, 0).Value = DecKin
-                    If DecIjou = 0 Then
+                    If DecIkkatuZei = 0 Then
                         .Cell("**鑑タイトル", 0, 0).Value = "御見積合計金額　（税抜）"
                     Else
                         .Cell("**鑑タイトル", 0, 0).Value = "御見積合計金額　（税込）"
@@ -1510,15 +1510,15 @@ Public Class FRM_DL21_001
                 ' last page of the order.
                 .Cell("**税抜金額", 0, 0).Attr.Format = "#,##0"
                 .Cell("**税抜金額", 0, 0).Value = DecZeiOff
-                If DecIjou <> 0 Then
+                If DecIkkatuZei <> 0 Then
                     ''**消費税(一括税額の合計)
                     If CInt(drArr(0).Item("TAX_PROC_FL")) = 2 Then
                         ' With TAX_PROC_FL 2, the tax total is printed as text in parentheses,
                         ' e.g. "(1,234)". DecKin then holds only KIN.
-                        .Cell("**消費税", 0, 0).Value = "(" & DecIjou.ToString("#,##0") & ")"
+                        .Cell("**消費税", 0, 0).Value = "(" & DecIkkatuZei.ToString("#,##0") & ")"
                     Else
                         .Cell("**消費税", 0, 0).Attr.Format = "#,##0"
-                        .Cell("**消費税", 0, 0).Value = DecIjou
+                        .Cell("**消費税", 0, 0).Value = DecIkkatuZei
                     End If
                 End If
                 ' Quote requests get no total amount cell.
