@@ -26,7 +26,7 @@ Partial Public Class FRM_D61_001
     ''' </summary>
     Private Sub SpdReNumber()
         Dim strMSG As String = ""
-        Dim bFalse As Boolean = False
+        Dim bDelChk As Boolean = False
         Dim i As Integer    ' Spreadのアクティブ行のインデックス：0～
         Dim lngRowMax As Integer
         Dim intDisp As Integer  ' Spreadの表示用行番号：1～
@@ -47,10 +47,10 @@ Partial Public Class FRM_D61_001
                 ' The upper bound keeps i on a row where a whole record still fits.
                 For i = 0 To lngRowMax - .DanSuu + 1 Step .DanSuu
 
-                    bFalse = GetCellValue_Boolean(spd1_Main, i + .Fld(C_COL_RENBAN_CHECK).Dan, _
+                    bDelChk = GetCellValue_Boolean(spd1_Main, i + .Fld(C_COL_RENBAN_CHECK).Dan, _
                                                   .Fld(C_COL_RENBAN_CHECK).Retu)
 
-                    If bFalse Then
+                    If bDelChk Then
                         spd1_Main.RowHeader.Cells(i, 0).Value = ""
                     Else
                         intDisp = intDisp + 1
