@@ -758,14 +758,14 @@ Partial Public Class OrderInputForm
 
         Select Case TypeName(sender)
             Case "Ctl_GcColorDate"
-                Dim xxx As Ctl_GcColorDate = CType(sender, Ctl_GcColorDate)
-                If IsNothing(xxx.Value) = False Then
+                Dim sDateCtl As Ctl_GcColorDate = CType(sender, Ctl_GcColorDate)
+                If IsNothing(sDateCtl.Value) = False Then
                     ' Two characters from offset 4 are selected, and only when a value exists, so
                     ' an empty date gets no selection.
-                    CType(xxx, EditBase).SelectionStart = 4
-                    CType(xxx, EditBase).SelectionLength = 2
+                    CType(sDateCtl, EditBase).SelectionStart = 4
+                    CType(sDateCtl, EditBase).SelectionLength = 2
                 End If
-                xxx = Nothing
+                sDateCtl = Nothing
 
         End Select
     End Sub
