@@ -247,7 +247,7 @@ Partial Public Class FRM_D31_001
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks>フォーカスセットの調整</remarks>
-    Private Sub chkSokuden_Chumon_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkSokuden_NyukaLabel.CheckedChanged
+    Private Sub chkSokuden_NyukaLabel_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkSokuden_NyukaLabel.CheckedChanged
 
         ' Only checking the box makes the update button usable; unchecking leaves its state as it
         ' is.
