@@ -542,7 +542,7 @@ Public Class StockAllocationForm
     ''' <param name="sender">発生元</param>
     ''' <param name="e">ｷｰﾌﾟﾚｽｲﾍﾞﾝﾄｵﾌﾞｼﾞｪｸﾄ</param>
     ''========================================================================================
-    Private Sub txtJigyouCd_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) _
+    Private Sub txtEditorNum_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) _
         Handles txtEditorNum.KeyDownArrow, txtEditorNum.KeyDown
         'キーが押された場合は、内容によって入力中のものを確定し、次のエディタを表示する
 
