@@ -4,7 +4,7 @@
 ''' </summary>
 Public Module InventoryCalculator
 
-    Private m_D06_ZAIKO_SerachJoken As typZaikoCalcInfo
+    Private m_D06_ZAIKO_SearchJoken As typZaikoCalcInfo
     Private m_ListMeisaiinpInfo As List(Of typZaikoCalcInfo)
     Private m_ListZaikoData As List(Of typZaikoCalcInfo)
     Private m_ds As DataSet
@@ -47,7 +47,7 @@ Public Module InventoryCalculator
             PO_OutRangeFl = False   '範囲外フラグ
 
             '引数のコンテキストを保持しておく(写し)
-            m_D06_ZAIKO_SerachJoken = PI_SerachJoken
+            m_D06_ZAIKO_SearchJoken = PI_SerachJoken
             ' The structure assignment above copies the conditions, so the change to SOUKO_CD
             ' below stays local. This list is the caller's own instance, not a copy, and the
             ' code here only reads it.
@@ -59,12 +59,12 @@ Public Module InventoryCalculator
             ' Out-of-range display searches all warehouses; the in-memory filter below then
             ' keeps only rows with usage.
             If PI_OutRangeDisp = True Then
-                m_D06_ZAIKO_SerachJoken.SOUKO_CD = ""
+                m_D06_ZAIKO_SearchJoken.SOUKO_CD = ""
             End If
 
             ' PI_SunpouEqual is False here, so sizes act as lower bounds. Only a negative
             ' result stops here; a result of 15 goes on with no stock rows.
-            rtn = GetZaikoData(m_D06_ZAIKO_SerachJoken, m_ds, PO_ErrMsg, False)
+            rtn = GetZaikoData(m_D06_ZAIKO_SearchJoken, m_ds, PO_ErrMsg, False)
             If rtn < 0 Then
                 Exit Try
             End If
@@ -176,17 +176,17 @@ Public Module InventoryCalculator
                     ' conditions, so each size is checked again here, with the search size as
                     ' a lower bound. A zero search size accepts any size of zero or more.
                     ' Example: a search of 100x50 keeps 120x50 and drops 90x60.
-                    If m_D06_ZAIKO_SerachJoken.SUNPOU_1 <= OneMeisaiInfo.SUNPOU_1 AndAlso _
-                    m_D06_ZAIKO_SerachJoken.SUNPOU_2 <= OneMeisaiInfo.SUNPOU_2 AndAlso _
-                    m_D06_ZAIKO_SerachJoken.SUNPOU_3 <= OneMeisaiInfo.SUNPOU_3 AndAlso _
-                    m_D06_ZAIKO_SerachJoken.SUNPOU_4 <= OneMeisaiInfo.SUNPOU_4 Then
+                    If m_D06_ZAIKO_SearchJoken.SUNPOU_1 <= OneMeisaiInfo.SUNPOU_1 AndAlso _
+                    m_D06_ZAIKO_SearchJoken.SUNPOU_2 <= OneMeisaiInfo.SUNPOU_2 AndAlso _
+                    m_D06_ZAIKO_SearchJoken.SUNPOU_3 <= OneMeisaiInfo.SUNPOU_3 AndAlso _
+                    m_D06_ZAIKO_SearchJoken.SUNPOU_4 <= OneMeisaiInfo.SUNPOU_4 Then
 
                         '2019/11/29 連結対応
-                        If m_D06_ZAIKO_SerachJoken.SOUKO_CD <> "" Then
+                        If m_D06_ZAIKO_SearchJoken.SOUKO_CD <> "" Then
                             ' When a search warehouse is given, rows of other warehouses are
                             ' dropped. If a dropped row carries usage, the caller is told
                             ' through PO_OutRangeFl.
-                            If m_D06_ZAIKO_SerachJoken.SOUKO_CD = OneMeisaiInfo.SOUKO_CD Then
+                            If m_D06_ZAIKO_SearchJoken.SOUKO_CD = OneMeisaiInfo.SOUKO_CD Then
                                 m_ListZaikoData.Add(OneMeisaiInfo)
                             Else
                                 If OneMeisaiInfo.SIYO_INSU <> 0 Then
