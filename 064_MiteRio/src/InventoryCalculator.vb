@@ -12,7 +12,7 @@ Public Module InventoryCalculator
     '在庫計算
 
     Public Function CalcZaiko(
-             ByVal PI_SerachJoken As typZaikoCalcInfo _
+             ByVal PI_SearchJoken As typZaikoCalcInfo _
            , ByRef PI_ListMeisaiinpInfo As List(Of typZaikoCalcInfo) _
            , ByRef PO_ListZaikoInfo As List(Of typZaikoCalcInfo) _
            , ByRef PO_ErrMsg As String _
@@ -20,7 +20,7 @@ Public Module InventoryCalculator
            , Optional ByVal PI_OutRangeDisp As Boolean = False _
            ) As Integer
 
-        '引数：PI_SerachJoken　--> 検索条件(在庫データ取得用)
+        '引数：PI_SearchJoken　--> 検索条件(在庫データ取得用)
         '     ：PI_ListMeisaiinpInfo　--> 画面内のすべての明細
 
         '戻り値：
@@ -47,7 +47,7 @@ Public Module InventoryCalculator
             PO_OutRangeFl = False   '範囲外フラグ
 
             '引数のコンテキストを保持しておく(写し)
-            m_D06_ZAIKO_SearchJoken = PI_SerachJoken
+            m_D06_ZAIKO_SearchJoken = PI_SearchJoken
             ' The structure assignment above copies the conditions, so the change to SOUKO_CD
             ' below stays local. This list is the caller's own instance, not a copy, and the
             ' code here only reads it.

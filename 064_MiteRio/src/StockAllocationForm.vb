@@ -56,7 +56,7 @@ Public Class StockAllocationForm
     Private m_JurHsuFl As FKDef.genmJurHsuFl
     Private m_OutRangeFl As Boolean = False
 
-    Public Sub New(ByVal PI_SerachJoken As InventoryCalculator.typZaikoCalcInfo,
+    Public Sub New(ByVal PI_SearchJoken As InventoryCalculator.typZaikoCalcInfo,
                    ByVal PO_ListMeisaiinpInfo As List(Of InventoryCalculator.typZaikoCalcInfo),
                    ByVal PI_Hijyu As Decimal,
                    ByVal PI_Metuke As Decimal,
@@ -74,19 +74,19 @@ Public Class StockAllocationForm
             m_curEditor = Nothing
             ' The caller's list is kept by reference and handed to CalcZaiko on every reload.
             m_ListMeisaiinpInfo = PO_ListMeisaiinpInfo
-            m_joken = PI_SerachJoken
+            m_joken = PI_SearchJoken
             m_Hijyu = PI_Hijyu
             m_Metuke = PI_Metuke
             m_JurKeiFl = PI_JyuKeiFL
             m_JurHsuFl = PI_JutHsuFl
 
-            txtHinCd.Text = PI_SerachJoken.HIN_CD
-            txtSunpou1.Value = PI_SerachJoken.SUNPOU_1
-            txtSunpou2.Value = PI_SerachJoken.SUNPOU_2
-            txtSunpou3.Value = PI_SerachJoken.SUNPOU_3
-            txtSunpou4.Value = PI_SerachJoken.SUNPOU_4
-            lblSoukoCd.Text = PI_SerachJoken.SOUKO_CD
-            lblSoukoRm.Text = PI_SerachJoken.SOUKO_RM
+            txtHinCd.Text = PI_SearchJoken.HIN_CD
+            txtSunpou1.Value = PI_SearchJoken.SUNPOU_1
+            txtSunpou2.Value = PI_SearchJoken.SUNPOU_2
+            txtSunpou3.Value = PI_SearchJoken.SUNPOU_3
+            txtSunpou4.Value = PI_SearchJoken.SUNPOU_4
+            lblSoukoCd.Text = PI_SearchJoken.SOUKO_CD
+            lblSoukoRm.Text = PI_SearchJoken.SOUKO_RM
 
             'スプレッドの定義
             If SetSpdDefine() <> 0 Then Exit Sub
