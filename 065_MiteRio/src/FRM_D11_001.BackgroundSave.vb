@@ -465,19 +465,19 @@ exit_function:
     '　機能：伝票更新ワーカークラス用逃がし先関数
     '===============================================================================
     Private Sub bgwKousin_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bgwKousin.DoWork
-        Dim itmp As Integer
+        Dim iRet As Integer
 
         '伝票更新処理
         Select Case m_BgKousin.TaskType
 
             Case bgKousinType.DataInsert
-                itmp = m_clsUri.InsertOneDenpyo_D11(m_UriNew, m_BgKousin.MntYmd, True _
+                iRet = m_clsUri.InsertOneDenpyo_D11(m_UriNew, m_BgKousin.MntYmd, True _
                                                     , m_BgKousin.ErrMsg, m_BgKousin.SaiWrnMsg, True)
                 ' -150 and -100 from the slip class are both reported as Warikomi. Every other
                 ' nonzero code is Err.
-                If itmp = -150 OrElse itmp = -100 Then
+                If iRet = -150 OrElse iRet = -100 Then
                     m_BgKousin.Result = bgKousinResult.Warikomi
-                ElseIf itmp = 0 Then
+                ElseIf iRet = 0 Then
                     m_BgKousin.Result = bgKousinResult.Ok
                 Else
                     m_BgKousin.Result = bgKousinResult.Err
@@ -487,21 +487,21 @@ exit_function:
 
                 ' Update passes the posting flag and closing date of the slip as it was read, not
                 ' as edited.
-                itmp = m_clsUri.UpdateOneDenpyo(m_UriNew, m_BgKousin.MntYmd, True _
+                iRet = m_clsUri.UpdateOneDenpyo(m_UriNew, m_BgKousin.MntYmd, True _
                                                        , m_UriOld.KEIJO_FL, m_UriOld.SIME_YMD, m_BgKousin.ErrMsg, True, False, True)
-                If itmp = -150 OrElse itmp = -100 Then
+                If iRet = -150 OrElse iRet = -100 Then
                     m_BgKousin.Result = bgKousinResult.Warikomi
-                ElseIf itmp = 0 Then
+                ElseIf iRet = 0 Then
                     m_BgKousin.Result = bgKousinResult.Ok
                 Else
                     m_BgKousin.Result = bgKousinResult.Err
                 End If
 
             Case bgKousinType.DataUpdate_IkkatuZei
-                itmp = m_clsUri.UpdateOneDenpyo_IkkatuZei(m_UriNew, m_BgKousin.MntYmd, True, m_BgKousin.ErrMsg, True)
-                If itmp = -150 OrElse itmp = -100 Then
+                iRet = m_clsUri.UpdateOneDenpyo_IkkatuZei(m_UriNew, m_BgKousin.MntYmd, True, m_BgKousin.ErrMsg, True)
+                If iRet = -150 OrElse iRet = -100 Then
                     m_BgKousin.Result = bgKousinResult.Warikomi
-                ElseIf itmp = 0 Then
+                ElseIf iRet = 0 Then
                     m_BgKousin.Result = bgKousinResult.Ok
                 Else
                     m_BgKousin.Result = bgKousinResult.Err
@@ -509,22 +509,22 @@ exit_function:
 
             Case bgKousinType.DataDelete
                 ' Delete works from the slip as read (m_UriOld), not from the edited data.
-                itmp = m_clsUri.DeleteOneDenpyo(m_UriOld, m_BgKousin.MntYmd, True, m_BgKousin.ErrMsg, True)
+                iRet = m_clsUri.DeleteOneDenpyo(m_UriOld, m_BgKousin.MntYmd, True, m_BgKousin.ErrMsg, True)
 
-                If itmp = -150 OrElse itmp = -100 Then
+                If iRet = -150 OrElse iRet = -100 Then
                     m_BgKousin.Result = bgKousinResult.Warikomi
-                ElseIf itmp = 0 Then
+                ElseIf iRet = 0 Then
                     m_BgKousin.Result = bgKousinResult.Ok
                 Else
                     m_BgKousin.Result = bgKousinResult.Err
                 End If
 
             Case bgKousinType.DataDelete_IkkatuZei
-                itmp = m_clsUri.DeleteOneDenpyo_IkkatuZei(m_UriOld, m_BgKousin.MntYmd, True, m_BgKousin.ErrMsg, True)
+                iRet = m_clsUri.DeleteOneDenpyo_IkkatuZei(m_UriOld, m_BgKousin.MntYmd, True, m_BgKousin.ErrMsg, True)
 
-                If itmp = -150 OrElse itmp = -100 Then
+                If iRet = -150 OrElse iRet = -100 Then
                     m_BgKousin.Result = bgKousinResult.Warikomi
-                ElseIf itmp = 0 Then
+                ElseIf iRet = 0 Then
                     m_BgKousin.Result = bgKousinResult.Ok
                 Else
                     m_BgKousin.Result = bgKousinResult.Err
