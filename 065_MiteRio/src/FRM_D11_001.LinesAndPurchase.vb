@@ -529,7 +529,7 @@ LOOPEND:
 
         typDs = New DataSet
         intErrNum = gcnnMain.ExecuteAdapter(strSQL, typDs, "")
-        If intErrNum <> 0 Then
+        If intErrNum <> Com01Def.Com01Err.Ok Then
             ' When no purchase-order line is linked to this order line, the result is 0 and
             ' nothing is added. Any other error fails with a message.
             If intErrNum = Com01Def.Com01Err.Inv Then
