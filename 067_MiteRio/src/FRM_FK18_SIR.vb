@@ -639,7 +639,7 @@ Exit_Function:
             iRet = gcnnMain.ExecuteAdapter(objBuilder.ToString(), objDs, "")
             objBuilder.Length = 0
 
-            If iRet <> 0 Then
+            If iRet <> Com01Def.Com01Err.Ok Then
                 ' Inv returns 15 and leaves PO_ErrMsg empty, so callers do not show a message for
                 ' it.
                 If iRet = Com01Def.Com01Err.Inv Then
@@ -720,7 +720,7 @@ Exit_Function:
             iRet = gcnnMain.ExecuteAdapter(objBuilder.ToString(), objDs, "")
             objBuilder.Length = 0
 
-            If iRet <> 0 Then
+            If iRet <> Com01Def.Com01Err.Ok Then
                 If iRet = Com01Def.Com01Err.Inv Then
                     iRtn = 15
                 Else
