@@ -122,7 +122,7 @@ Partial Public Class FRM_D11_001
                         ' the Err path reports whatever message the lookup put in sERR_MSG.
                         iStatus = Seek_D31_SIR_HD_2(m_UriOld.Bd(ii).SIR_DATA_NO, sERR_MSG)
                         Select Case iStatus
-                            Case 15
+                            Case Com01Def.Com01Err.Inv
                                 'この場合エラーメッセージはセットせず正常終了とする。
                             Case Com01Def.Com01Err.Ok
                                 ' This grows the array by one. For example, after ReDim (0) the
