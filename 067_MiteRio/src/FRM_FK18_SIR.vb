@@ -63,8 +63,8 @@ Public Class FRM_FK18_SIR
         Catch ex As Exception
             Dim st1 As New StackTrace()
             Dim st2 As StackFrame = st1.GetFrame(0)
-            sErrMsg = ex.Message + CStr(vbCrLf) + CStr(vbCrLf) +
-                        st2.GetMethod().ReflectedType.ToString() + CStr(vbCrLf) +
+            sErrMsg = ex.Message + vbCrLf + vbCrLf +
+                        st2.GetMethod().ReflectedType.ToString() + vbCrLf +
                         st2.GetMethod().Name
         Finally
             If sErrMsg <> "" Then
@@ -183,8 +183,8 @@ Public Class FRM_FK18_SIR
             Dim st1 As New StackTrace()
             Dim st2 As StackFrame = st1.GetFrame(0)
 
-            PO_ErrMsg = ex.Message + CStr(vbCrLf) + CStr(vbCrLf) +
-                        st2.GetMethod().ReflectedType.ToString() + CStr(vbCrLf) +
+            PO_ErrMsg = ex.Message + vbCrLf + vbCrLf +
+                        st2.GetMethod().ReflectedType.ToString() + vbCrLf +
                         st2.GetMethod().Name
         End Try
 
@@ -277,8 +277,8 @@ Exit_Function:
         Catch ex As Exception
             Dim st1 As New StackTrace()
             Dim st2 As StackFrame = st1.GetFrame(0)
-            sErrMsg = ex.Message + CStr(vbCrLf) + CStr(vbCrLf) +
-                        st2.GetMethod().ReflectedType.ToString() + CStr(vbCrLf) +
+            sErrMsg = ex.Message + vbCrLf + vbCrLf +
+                        st2.GetMethod().ReflectedType.ToString() + vbCrLf +
                         st2.GetMethod().Name
         Finally
             If bRtn = False Then
@@ -463,8 +463,8 @@ Exit_Function:
         Catch ex As Exception
             Dim st1 As New StackTrace()
             Dim st2 As StackFrame = st1.GetFrame(0)
-            sErrMsg = ex.Message + CStr(vbCrLf) + CStr(vbCrLf) +
-                        st2.GetMethod().ReflectedType.ToString() + CStr(vbCrLf) +
+            sErrMsg = ex.Message + vbCrLf + vbCrLf +
+                        st2.GetMethod().ReflectedType.ToString() + vbCrLf +
                         st2.GetMethod().Name
         Finally
             If sErrMsg <> "" Then
@@ -545,8 +545,8 @@ Exit_Function:
             Dim st1 As New StackTrace()
             Dim st2 As StackFrame = st1.GetFrame(0)
 
-            PO_ErrMsg = ex.Message + CStr(vbCrLf) + CStr(vbCrLf) +
-                        st2.GetMethod().ReflectedType.ToString() + CStr(vbCrLf) +
+            PO_ErrMsg = ex.Message + vbCrLf + vbCrLf +
+                        st2.GetMethod().ReflectedType.ToString() + vbCrLf +
                         st2.GetMethod().Name
         End Try
 
@@ -591,8 +591,8 @@ Exit_Function:
             Dim st1 As New StackTrace()
             Dim st2 As StackFrame = st1.GetFrame(0)
 
-            PO_ErrMsg = ex.Message + CStr(vbCrLf) + CStr(vbCrLf) +
-                        st2.GetMethod().ReflectedType.ToString() + CStr(vbCrLf) +
+            PO_ErrMsg = ex.Message + vbCrLf + vbCrLf +
+                        st2.GetMethod().ReflectedType.ToString() + vbCrLf +
                         st2.GetMethod().Name
         End Try
 
@@ -663,8 +663,8 @@ Exit_Function:
             Dim st1 As New StackTrace()
             Dim st2 As StackFrame = st1.GetFrame(0)
 
-            PO_ErrMsg = ex.Message + CStr(vbCrLf) + CStr(vbCrLf) +
-                        st2.GetMethod().ReflectedType.ToString() + CStr(vbCrLf) +
+            PO_ErrMsg = ex.Message + vbCrLf + vbCrLf +
+                        st2.GetMethod().ReflectedType.ToString() + vbCrLf +
                         st2.GetMethod().Name
 
         Finally
@@ -740,8 +740,8 @@ Exit_Function:
             Dim st1 As New StackTrace()
             Dim st2 As StackFrame = st1.GetFrame(0)
 
-            PO_ErrMsg = ex.Message + CStr(vbCrLf) + CStr(vbCrLf) +
-                        st2.GetMethod().ReflectedType.ToString() + CStr(vbCrLf) +
+            PO_ErrMsg = ex.Message + vbCrLf + vbCrLf +
+                        st2.GetMethod().ReflectedType.ToString() + vbCrLf +
                         st2.GetMethod().Name
 
         Finally
@@ -788,8 +788,8 @@ Exit_Function:
             Dim st1 As New StackTrace()
             Dim st2 As StackFrame = st1.GetFrame(0)
 
-            PO_ErrMsg = ex.Message + CStr(vbCrLf) + CStr(vbCrLf) +
-                        st2.GetMethod().ReflectedType.ToString() + CStr(vbCrLf) +
+            PO_ErrMsg = ex.Message + vbCrLf + vbCrLf +
+                        st2.GetMethod().ReflectedType.ToString() + vbCrLf +
                         st2.GetMethod().Name
         End Try
 
@@ -857,8 +857,8 @@ Exit_Function:
         Catch ex As Exception
             Dim st1 As New StackTrace()
             Dim st2 As StackFrame = st1.GetFrame(0)
-            sErrMsg = ex.Message + CStr(vbCrLf) + CStr(vbCrLf) +
-                        st2.GetMethod().ReflectedType.ToString() + CStr(vbCrLf) +
+            sErrMsg = ex.Message + vbCrLf + vbCrLf +
+                        st2.GetMethod().ReflectedType.ToString() + vbCrLf +
                         st2.GetMethod().Name
 
         Finally
@@ -967,8 +967,8 @@ Exit_Function:
         Catch ex As Exception
             Dim st1 As New StackTrace()
             Dim st2 As StackFrame = st1.GetFrame(0)
-            PO_ErrMsg = ex.Message + CStr(vbCrLf) + CStr(vbCrLf) +
-                        st2.GetMethod().ReflectedType.ToString() + CStr(vbCrLf) +
+            PO_ErrMsg = ex.Message + vbCrLf + vbCrLf +
+                        st2.GetMethod().ReflectedType.ToString() + vbCrLf +
                         st2.GetMethod().Name
         End Try
 
@@ -1075,8 +1075,8 @@ Exit_Function:
         Catch ex As Exception
             Dim st1 As New StackTrace()
             Dim st2 As StackFrame = st1.GetFrame(0)
-            PO_ErrMsg = ex.Message + CStr(vbCrLf) + CStr(vbCrLf) +
-                        st2.GetMethod().ReflectedType.ToString() + CStr(vbCrLf) +
+            PO_ErrMsg = ex.Message + vbCrLf + vbCrLf +
+                        st2.GetMethod().ReflectedType.ToString() + vbCrLf +
                         st2.GetMethod().Name
         End Try
 
@@ -1176,8 +1176,8 @@ Exit_Function:
         Catch ex As Exception
             Dim st1 As New StackTrace()
             Dim st2 As StackFrame = st1.GetFrame(0)
-            PO_ErrMsg = ex.Message + CStr(vbCrLf) + CStr(vbCrLf) +
-                        st2.GetMethod().ReflectedType.ToString() + CStr(vbCrLf) +
+            PO_ErrMsg = ex.Message + vbCrLf + vbCrLf +
+                        st2.GetMethod().ReflectedType.ToString() + vbCrLf +
                         st2.GetMethod().Name
         End Try
 
@@ -1218,8 +1218,8 @@ Exit_Function:
         Catch ex As Exception
             Dim st1 As New StackTrace()
             Dim st2 As StackFrame = st1.GetFrame(0)
-            sErrMsg = ex.Message + CStr(vbCrLf) + CStr(vbCrLf) +
-                            st2.GetMethod().ReflectedType.ToString() + CStr(vbCrLf) +
+            sErrMsg = ex.Message + vbCrLf + vbCrLf +
+                            st2.GetMethod().ReflectedType.ToString() + vbCrLf +
                             st2.GetMethod().Name
         Finally
             If sErrMsg <> "" Then
@@ -1253,8 +1253,8 @@ Exit_Function:
         Catch ex As Exception
             Dim st1 As New StackTrace()
             Dim st2 As StackFrame = st1.GetFrame(0)
-            m_sBgErrMsg = ex.Message + CStr(vbCrLf) + CStr(vbCrLf) +
-                            st2.GetMethod().ReflectedType.ToString() + CStr(vbCrLf) +
+            m_sBgErrMsg = ex.Message + vbCrLf + vbCrLf +
+                            st2.GetMethod().ReflectedType.ToString() + vbCrLf +
                             st2.GetMethod().Name
         End Try
     End Sub
@@ -1300,8 +1300,8 @@ Exit_Function:
         Catch ex As Exception
             Dim st1 As New StackTrace()
             Dim st2 As StackFrame = st1.GetFrame(0)
-            sErrMsg = ex.Message + CStr(vbCrLf) + CStr(vbCrLf) +
-                        st2.GetMethod().ReflectedType.ToString() + CStr(vbCrLf) +
+            sErrMsg = ex.Message + vbCrLf + vbCrLf +
+                        st2.GetMethod().ReflectedType.ToString() + vbCrLf +
                         st2.GetMethod().Name
         Finally
             ' Clearing m_ds makes SelectData leave at its first check after a failed search.
