@@ -343,10 +343,10 @@ Partial Public Class FRM_D11_001
 
                         '当転検在庫単価計算用
                         '　ロット単価
-                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(62).Dan, .Fld(62).Retu, PI_MeiJLineNoInput.INSU)
-                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(63).Dan, .Fld(63).Retu, PI_MeiJLineNoInput.JUR)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.JyuInsu).Dan, .Fld(fldId.JyuInsu).Retu, PI_MeiJLineNoInput.INSU)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.JyuJur).Dan, .Fld(fldId.JyuJur).Retu, PI_MeiJLineNoInput.JUR)
                         SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.JyuNagasa).Dan, .Fld(fldId.JyuNagasa).Retu, PI_MeiJLineNoInput.JYU_NAGASA)
-                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(65).Dan, .Fld(65).Retu, PI_MeiJLineNoInput.KIN)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.JyuKin).Dan, .Fld(fldId.JyuKin).Retu, PI_MeiJLineNoInput.KIN)
 
                         '請求書用数量単価計算
                         '　出荷数量に応じて単価を内消費税端数処理する
@@ -724,10 +724,10 @@ Partial Public Class FRM_D11_001
 
                     '当転検在庫単価計算用
                     '　ロット単価
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(62).Dan, .Fld(62).Retu, PI_MeiJLineNoInput.INSU)
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(63).Dan, .Fld(63).Retu, PI_MeiJLineNoInput.JUR)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.JyuInsu).Dan, .Fld(fldId.JyuInsu).Retu, PI_MeiJLineNoInput.INSU)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.JyuJur).Dan, .Fld(fldId.JyuJur).Retu, PI_MeiJLineNoInput.JUR)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.JyuNagasa).Dan, .Fld(fldId.JyuNagasa).Retu, PI_MeiJLineNoInput.JYU_NAGASA)
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(65).Dan, .Fld(65).Retu, PI_MeiJLineNoInput.KIN)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.JyuKin).Dan, .Fld(fldId.JyuKin).Retu, PI_MeiJLineNoInput.KIN)
 
                     '請求書用数量単価計算
                     '　出荷数量に応じて単価を内消費税端数処理する
