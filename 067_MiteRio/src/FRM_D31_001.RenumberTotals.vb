@@ -341,7 +341,7 @@ Partial Public Class FRM_D31_001
 					If Bl_DeleteRow = False Then
 						I_DataNo = SpdComm.GetCellValue_Integer(spd1_Main, I_Row + .Fld(fldId.HDATA_NO).Dan, .Fld(fldId.HDATA_NO).Retu)
 						I_MeiSeq = SpdComm.GetCellValue_Integer(spd1_Main, I_Row + .Fld(fldId.HMEI_SEQ).Dan, .Fld(fldId.HMEI_SEQ).Retu)
-						Cur_Insu = SpdComm.GetCellValue_Decimal(spd1_Main, I_Row + .Fld(20).Dan, .Fld(20).Retu)
+						Cur_Insu = SpdComm.GetCellValue_Decimal(spd1_Main, I_Row + .Fld(fldId.INSU).Dan, .Fld(fldId.INSU).Retu)
 						Cur_Kin = SpdComm.GetCellValue_Decimal(spd1_Main, I_Row + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu)
 						I_KazeiKbn = SpdComm.GetCellValue_Integer(spd1_Main, I_Row + .Fld(fldId.ZEIRIT).Dan, .Fld(fldId.ZEIRIT).Retu)
 						Cur_Zei = SpdComm.GetCellValue_Decimal(spd1_Main, I_Row + .Fld(fldId.ZEIOFF).Dan, .Fld(fldId.ZEIOFF).Retu)
