@@ -74,17 +74,17 @@ Partial Public Class FRM_D31_001
                                     FugoFlg = GrapeCity.Win.Editors.ValueSignControl.None
                                 End If
                             Case 32
-                                Dim tmp As Integer
+                                Dim wFugo As Integer
                                 ' Sign for this column is the product of the quantity and
                                 ' unit-price signs: -1 * 1 = -1 restricts to negative, -1 * -1 = 1
                                 ' leaves it open. If either sign is 0 the product is 0 and
                                 ' KNG_FUGO decides instead.
-                                tmp = (m_DenkuSir(DenkuIdx).SUR_FUGO * m_DenkuSir(DenkuIdx).TANKA_FUGO)
-                                If tmp = 0 Then
-                                    tmp = m_DenkuSir(DenkuIdx).KNG_FUGO
+                                wFugo = (m_DenkuSir(DenkuIdx).SUR_FUGO * m_DenkuSir(DenkuIdx).TANKA_FUGO)
+                                If wFugo = 0 Then
+                                    wFugo = m_DenkuSir(DenkuIdx).KNG_FUGO
                                 End If
 
-                                If tmp = -1 AndAlso (dNum <= 0) Then
+                                If wFugo = -1 AndAlso (dNum <= 0) Then
                                     FugoFlg = GrapeCity.Win.Editors.ValueSignControl.Negative
                                 Else
                                     FugoFlg = GrapeCity.Win.Editors.ValueSignControl.None
