@@ -165,9 +165,9 @@ Partial Public Class FRM_D31_001
                     SirBd_Old.LOT_NO = GetCellValue_String(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.LOT_NO).Dan), spdListInfo.Fld(fldId.LOT_NO).Retu)
                     ' The value is read as text so that a blank or non-numeric cell gives 0
                     ' instead of failing the conversion.
-                    Dim wk As String = GetCellValue_String(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.LOT_RENBAN).Dan), spdListInfo.Fld(fldId.LOT_RENBAN).Retu)
-                    If IsNumeric(wk) Then
-                        SirBd_Old.LOT_RENBAN = CType(wk, Integer)
+                    Dim wkLotRenban As String = GetCellValue_String(spd1_Main, (Thread_Index + spdListInfo.Fld(fldId.LOT_RENBAN).Dan), spdListInfo.Fld(fldId.LOT_RENBAN).Retu)
+                    If IsNumeric(wkLotRenban) Then
+                        SirBd_Old.LOT_RENBAN = CType(wkLotRenban, Integer)
                     Else
                         SirBd_Old.LOT_RENBAN = 0
                     End If
