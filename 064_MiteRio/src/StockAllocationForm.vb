@@ -18,10 +18,10 @@ Public Class StockAllocationForm
     ''' </summary>
     Private Enum enmCol
         SoukoRm
-        Sunppou_1
-        Sunppou_2
-        Sunppou_3
-        Sunppou_4
+        Sunpou_1
+        Sunpou_2
+        Sunpou_3
+        Sunpou_4
         Jitu_Insu
         Yuko_Insu
         Siyo_Insu
@@ -1018,17 +1018,17 @@ Public Class StockAllocationForm
                     With spdZaiko.ActiveSheet
                         'スタイルセット
                         .Cells(ii, 0, ii, enmCol.Moto_Siyo_Insu).StyleName = C_STYLENAME_TEXT   '倉庫略名
-                        .Cells(ii, 1, ii, enmCol.Sunppou_4).StyleName = C_STYLENAME_SUNPOU '寸法
+                        .Cells(ii, 1, ii, enmCol.Sunpou_4).StyleName = C_STYLENAME_SUNPOU '寸法
                         .Cells(ii, 5, ii, enmCol.Yuko_Insu).StyleName = C_STYLENAME_SUR    '在庫員数、有効在庫
                         .Cells(ii, 7, ii, enmCol.Siyo_Insu).StyleName = C_STYLENAME_SUR    '今回使用員数
                         .Cells(ii, enmCol.SetudanFl).StyleName = C_STYLENAME_CHK           '切断
 
                         .Cells(ii, enmCol.HenkoFlg).Value = 0
                         .Cells(ii, enmCol.SoukoRm).Text = objListRowInfo.SOUKO_RM
-                        .Cells(ii, enmCol.Sunppou_1).Value = objListRowInfo.SUNPOU_1
-                        .Cells(ii, enmCol.Sunppou_2).Value = objListRowInfo.SUNPOU_2
-                        .Cells(ii, enmCol.Sunppou_3).Value = objListRowInfo.SUNPOU_3
-                        .Cells(ii, enmCol.Sunppou_4).Value = objListRowInfo.SUNPOU_4
+                        .Cells(ii, enmCol.Sunpou_1).Value = objListRowInfo.SUNPOU_1
+                        .Cells(ii, enmCol.Sunpou_2).Value = objListRowInfo.SUNPOU_2
+                        .Cells(ii, enmCol.Sunpou_3).Value = objListRowInfo.SUNPOU_3
+                        .Cells(ii, enmCol.Sunpou_4).Value = objListRowInfo.SUNPOU_4
                         .Cells(ii, enmCol.Jitu_Insu).Value = objListRowInfo.JITU_INSU
                         ' The available column shows YUKO_INSU plus JITU_INSU. Moto_Yuko_Insu
                         ' below must hold the same sum, or the recalculation after an edit starts
@@ -1065,9 +1065,9 @@ Public Class StockAllocationForm
             End If
 
             If FK01.gunyUSE_SUNPOU_3 = FKDef.genmKyokaKbn.Nasi Then
-                spdZaiko.ActiveSheet.Columns(enmCol.Sunppou_3).Visible = False
+                spdZaiko.ActiveSheet.Columns(enmCol.Sunpou_3).Visible = False
             Else
-                spdZaiko.ActiveSheet.Columns(enmCol.Sunppou_3).Visible = True
+                spdZaiko.ActiveSheet.Columns(enmCol.Sunpou_3).Visible = True
             End If
 
             '編集可能行があればセルを移動する
@@ -1128,10 +1128,10 @@ Public Class StockAllocationForm
                         objListHikiateInfo.HIN_CD = txtHinCd.Text.Trim()
                         objListHikiateInfo.SOUKO_RM = .Cells(ii, enmCol.SoukoRm).Text.Trim()
                         objListHikiateInfo.SOUKO_CD = .Cells(ii, enmCol.SoukoCd).Text.Trim()
-                        objListHikiateInfo.SUNPOU_1 = CDec(.Cells(ii, enmCol.Sunppou_1).Value)
-                        objListHikiateInfo.SUNPOU_2 = CDec(.Cells(ii, enmCol.Sunppou_2).Value)
-                        objListHikiateInfo.SUNPOU_3 = CDec(.Cells(ii, enmCol.Sunppou_3).Value)
-                        objListHikiateInfo.SUNPOU_4 = CDec(.Cells(ii, enmCol.Sunppou_4).Value)
+                        objListHikiateInfo.SUNPOU_1 = CDec(.Cells(ii, enmCol.Sunpou_1).Value)
+                        objListHikiateInfo.SUNPOU_2 = CDec(.Cells(ii, enmCol.Sunpou_2).Value)
+                        objListHikiateInfo.SUNPOU_3 = CDec(.Cells(ii, enmCol.Sunpou_3).Value)
+                        objListHikiateInfo.SUNPOU_4 = CDec(.Cells(ii, enmCol.Sunpou_4).Value)
                         objListHikiateInfo.SIYO_INSU = CDec(.Cells(ii, enmCol.Siyo_Insu).Value)
 
                         '単位重量計算
