@@ -61,7 +61,7 @@ Public Class StockAllocationForm
                    ByVal PI_Hijyu As Decimal,
                    ByVal PI_Metuke As Decimal,
                    ByVal PI_JyuKeiFL As FKDef.genmJurKeiFl,
-                   ByVal PI_JutHsuFl As FKDef.genmJurHsuFl)
+                   ByVal PI_JurHsuFl As FKDef.genmJurHsuFl)
 
         Dim strMsg As String
 
@@ -78,7 +78,7 @@ Public Class StockAllocationForm
             m_Hijyu = PI_Hijyu
             m_Metuke = PI_Metuke
             m_JurKeiFl = PI_JyuKeiFL
-            m_JurHsuFl = PI_JutHsuFl
+            m_JurHsuFl = PI_JurHsuFl
 
             txtHinCd.Text = PI_SearchJoken.HIN_CD
             txtSunpou1.Value = PI_SearchJoken.SUNPOU_1
