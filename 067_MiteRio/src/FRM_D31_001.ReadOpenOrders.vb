@@ -38,7 +38,7 @@ Partial Public Class FRM_D31_001
     ''' <summary>
     '''   入力された仕入先の未入荷の発注データボディを取得し、配列にセットする関数
     ''' </summary>
-    ''' <param name="PI_SirsiCd">      (INP)対象仕入先コード</param>
+    ''' <param name="PI_SirskCd">      (INP)対象仕入先コード</param>
     ''' <param name="PI_HDataNoLst">   (INP)対象発注No一覧</param>
     ''' <param name="PO_BdLst">        (OUT)発注データボディ一覧</param>
     ''' <param name="PO_HDataNoCnt">   (OUT)レコード数</param>
@@ -51,7 +51,7 @@ Partial Public Class FRM_D31_001
     ''' <remarks>
     ''' </remarks>
     '''************************************************************************************************
-    Private Function Read_D22_HTU_BD_Minyuuka(ByVal PI_SirsiCd As String,
+    Private Function Read_D22_HTU_BD_Minyuuka(ByVal PI_SirskCd As String,
                                               ByRef PI_HDataNoLst As List(Of Integer),
                                               ByRef PO_BdLst As List(Of typMeiHLineNoInput),
                                               ByRef PO_HDataNoCnt As Integer,
@@ -223,7 +223,7 @@ Partial Public Class FRM_D31_001
             sbSql.AppendLine("WHERE ")
             ' Single quotes in the supplier code are doubled so the value stays inside one SQL
             ' string literal.
-            sbSql.AppendLine(" D21.SIRSK_CD = '" & Replace(PI_SirsiCd, "'", "''") & "' AND ")
+            sbSql.AppendLine(" D21.SIRSK_CD = '" & Replace(PI_SirskCd, "'", "''") & "' AND ")
             ' The first number is written before the loop and the rest get a leading comma, so
             ' PI_HDataNoLst must hold at least one entry. On an empty list, index 0 throws, the
             ' Catch below fills PO_ErrMsg, and the result stays -255. For example, {5, 8, 9} gives
