@@ -133,7 +133,7 @@ Partial Public Class FRM_D11_001
 
                             ' Only warehouses flagged in use and belonging to the signed-in user's
                             ' business group are offered.
-                            If FK02.FK02_Search_Souko(CStr(Me.txtEditorStr_Nm.Text), True, FK02.FK02Siyokbn.SiyoOn, Me.m_Tanto.JIGYOU_CD) = C_NORMAL Then
+                            If FK02.FK02_Search_Souko(Me.txtEditorStr_Nm.Text, True, FK02.FK02Siyokbn.SiyoOn, Me.m_Tanto.JIGYOU_CD) = C_NORMAL Then
 
                                 With Me.m_MeisaiInput_Souko
 
@@ -191,7 +191,7 @@ Partial Public Class FRM_D11_001
                             e.Handled = True
                             e.Handled = True
 
-                            If FK02.FK02_Search_Souko(CStr(Me.txtEditorStr_Nm.Text), True, FK02.FK02Siyokbn.SiyoOn, Me.m_Tanto.JIGYOU_CD) = C_NORMAL Then
+                            If FK02.FK02_Search_Souko(Me.txtEditorStr_Nm.Text, True, FK02.FK02Siyokbn.SiyoOn, Me.m_Tanto.JIGYOU_CD) = C_NORMAL Then
 
                                 With Me.m_MeisaiInput_Souko
 
