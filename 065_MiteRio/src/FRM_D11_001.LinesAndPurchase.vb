@@ -91,8 +91,8 @@ Partial Public Class FRM_D11_001
                 ' formatted with its own display format.
                 If PI_SurKanriKbn = FKDef.genmSurKanriKbn.KanriJur Then
 
-                    strJituZaiJur = CStr(Format(typGenZaiko.JituJur, gstrFmtJurSyosuDisp))
-                    strYukoZaiJur = CStr(Format(typGenZaiko.YukoJur, gstrFmtJurSyosuDisp))
+                    strJituZaiJur = Format(typGenZaiko.JituJur, gstrFmtJurSyosuDisp)
+                    strYukoZaiJur = Format(typGenZaiko.YukoJur, gstrFmtJurSyosuDisp)
 
                     ' The flag decides whether effective stock or actual stock is compared. The
                     ' message shows both values either way.
@@ -171,8 +171,8 @@ Partial Public Class FRM_D11_001
 
                 Else
 
-                    strJituZaiSur = CStr(Format(typGenZaiko.JituSur, gstrFmtSurSyosuDisp))
-                    strYukoZaiSur = CStr(Format(typGenZaiko.YukoSur, gstrFmtSurSyosuDisp))
+                    strJituZaiSur = Format(typGenZaiko.JituSur, gstrFmtSurSyosuDisp)
+                    strYukoZaiSur = Format(typGenZaiko.YukoSur, gstrFmtSurSyosuDisp)
 
                     If gkinoJYU_PRIORITY_YUKOZAIKO Then
 
