@@ -227,7 +227,7 @@ Partial Public Class FRM_D31_001
         WW_DenNo = ""
         WW_SetDenNo = ""
         Try
-            WW_DenNo = CStr(txtDenNo.Text)
+            WW_DenNo = txtDenNo.Text
             '伝票番号が空の場合、大きい数字で代用(伝票番号昇順で一番後の論理削除されていないレコードを検索する)
             If WW_DenNo.Trim = "" Then
                 ' A blank slip number is replaced with 999999999, so "previous" starts from the
