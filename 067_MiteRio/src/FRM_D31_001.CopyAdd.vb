@@ -549,8 +549,8 @@ Partial Public Class FRM_D31_001
             End If
 
             If (bOkFlag = False) Then
-                MessageBox.Show(CStr("この画面での処理を継続できない状態となりましたので、一旦終了ボタンを押して、") & vbNewLine & _
-                                CStr("メニューから再度この画面を呼び出して下さい。"), _
+                MessageBox.Show("この画面での処理を継続できない状態となりましたので、一旦終了ボタンを押して、" & vbNewLine & _
+                                "メニューから再度この画面を呼び出して下さい。", _
                                 C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
