@@ -720,8 +720,7 @@ Partial Public Class OrderInputForm
         Finally
             If wErrMsg <> "" Then
 
-                Dim dMsg As String = wErrMsg
-                System.Windows.Forms.MessageBox.Show(dMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                System.Windows.Forms.MessageBox.Show(wErrMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 
             End If
 
