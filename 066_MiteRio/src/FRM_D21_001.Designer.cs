@@ -47,7 +47,7 @@ namespace MiteRio
 							{
 								argudt.Retu = 0;
 								argudt.Dan = 0;
-								argudt.RowSpan = checked((int)m_SpdInfo.DanSuu);
+								argudt.RowSpan = m_SpdInfo.DanSuu;
 								argudt.IsSkip = true;
 								argudt.CellStyleNm = C_STYLENAME_CHK;
 								argudt.ValueAsNewRow = false;
