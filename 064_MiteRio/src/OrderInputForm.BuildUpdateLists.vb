@@ -50,7 +50,7 @@ Partial Public Class OrderInputForm
         Dim SeekRtn As Integer
         Dim MeiSeq As Integer
         Dim i As Integer
-        Dim SerchCnt As Integer
+        Dim SearchCnt As Integer
         Dim chkFl As Boolean
         Dim TmpBd As CLS_D06_Jyu.gtypJyuBd = Nothing
         '初期化
@@ -83,10 +83,10 @@ Partial Public Class OrderInputForm
 
                 If MDL_Main.g_TotalByZeirit.Count > 0 Then
                     For i = 0 To MDL_Main.g_TotalByZeirit.Count - 1
-                        For SerchCnt = 0 To m_JyuNew.Bd.Count - 1
-                            If m_JyuNew.Bd(SerchCnt).DelChk = False Then
+                        For SearchCnt = 0 To m_JyuNew.Bd.Count - 1
+                            If m_JyuNew.Bd(SearchCnt).DelChk = False Then
                                 '取得した消費税のコードと、入力されている消費税のコードが一致した場合、金額格納
-                                TmpBd = m_JyuNew.Bd(SerchCnt)
+                                TmpBd = m_JyuNew.Bd(SearchCnt)
                                 If MDL_Main.g_TotalByZeirit(i).KAZEI_CD = TmpBd.KAZEI_CD AndAlso MDL_Main.g_TotalByZeirit(i).ZEIRIT = TmpBd.ZEIRIT Then
                                     If m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.DenUti Then
                                         '一括の場合は、ZEIOFFを更新用端数調整し、ZEIOFFに定額消費税を加算する
@@ -97,7 +97,7 @@ Partial Public Class OrderInputForm
                                         '一括以外の場合は、定額消費税をZEIに加算する
                                         TmpBd.ZEI += MDL_Main.g_TotalByZeirit(i).HasuuZei
                                     End If
-                                    m_JyuNew.Bd(SerchCnt) = TmpBd
+                                    m_JyuNew.Bd(SearchCnt) = TmpBd
                                     ' Only the first live line with the same KAZEI_CD and ZEIRIT
                                     ' takes the rate's HasuuZei, so it is added once per rate, not
                                     ' once per line.
@@ -110,22 +110,22 @@ Partial Public Class OrderInputForm
 
             End If
 
-            For SerchCnt = 0 To m_JyuNew.Bd.Count - 1
+            For SearchCnt = 0 To m_JyuNew.Bd.Count - 1
                 '行が削除されていなかった場合のみ。
-                If m_JyuNew.Bd(SerchCnt).DelChk = False Then
-                    TmpBd = m_JyuNew.Bd(SerchCnt)
+                If m_JyuNew.Bd(SearchCnt).DelChk = False Then
+                    TmpBd = m_JyuNew.Bd(SearchCnt)
 
                     '枝番が無ければ設定
                     If TmpBd.JMEI_SEQ = 0 Then
                         MeiSeq = MeiSeq + 1
                         TmpBd.JMEI_SEQ = MeiSeq
                     End If
-                    m_JyuNew.Bd(SerchCnt) = TmpBd
+                    m_JyuNew.Bd(SearchCnt) = TmpBd
                 End If
 
                 ZaikoHikiateInfo.Initialize()
                 '関連付けが有れば在庫情報を更新
-                TmpBd = m_JyuNew.Bd(SerchCnt)
+                TmpBd = m_JyuNew.Bd(SearchCnt)
                 If TmpBd.YUKO_ZAIKO_LISTINDEX <> -1 Then
                     '在庫引当関連も更新
                     ZaikoHikiateInfo = m_ZaikoHikiateInfo_Denpyo.Item(TmpBd.YUKO_ZAIKO_LISTINDEX)
@@ -143,7 +143,7 @@ Partial Public Class OrderInputForm
                     End If
                     ' This step also runs for deleted rows, so the linked allocation of a deleted
                     ' row is marked Del.
-                    If m_JyuNew.Bd(SerchCnt).DelChk Then
+                    If m_JyuNew.Bd(SearchCnt).DelChk Then
                         ZaikoHikiateInfo.KousinSiji = CLS_D06_Jyu.enmKouSiji.Del
                     Else
                         ZaikoHikiateInfo.KousinSiji = CLS_D06_Jyu.enmKouSiji.Add
@@ -153,11 +153,11 @@ Partial Public Class OrderInputForm
 #Region "発注済み情報を画面配列へ格納"
                 ' A nonzero HDATA_NO links the line to a purchase order; each HDATA_NO is looked
                 ' up once.
-                If m_JyuNew.Bd(SerchCnt).HDATA_NO <> 0 Then
+                If m_JyuNew.Bd(SearchCnt).HDATA_NO <> 0 Then
                     '既に画面でかぶりを排除した後
                     chkFl = False
                     For i = 1 To m_DoujiEditHtu.Length - 1
-                        If m_DoujiEditHtu(i).HDATA_NO = m_JyuNew.Bd(SerchCnt).HDATA_NO Then
+                        If m_DoujiEditHtu(i).HDATA_NO = m_JyuNew.Bd(SearchCnt).HDATA_NO Then
                             chkFl = True
                             Exit For
                         End If
@@ -165,7 +165,7 @@ Partial Public Class OrderInputForm
                     If chkFl = False Then
 
                         'かぶってなければ同時発注情報を呼んで表示させる
-                        SeekRtn = Seek_D21_HTU_HD_2(m_JyuNew.Bd(SerchCnt).HDATA_NO, PO_ErrMsg)
+                        SeekRtn = Seek_D21_HTU_HD_2(m_JyuNew.Bd(SearchCnt).HDATA_NO, PO_ErrMsg)
                         Select Case SeekRtn
                             ' 15 leaves the order out without error; any other nonzero result ends
                             ' the method with -255.
@@ -176,9 +176,9 @@ Partial Public Class OrderInputForm
                                 i = m_DoujiEditHtu.Length
                                 ReDim Preserve m_DoujiEditHtu(i)
                                 With m_DoujiEditHtu(i)
-                                    .HDATA_NO = m_JyuNew.Bd(SerchCnt).HDATA_NO
-                                    .SIRSK_CD = m_JyuNew.Bd(SerchCnt).SIRSK_CD
-                                    .SIRSK_RM = m_JyuNew.Bd(SerchCnt).SIRSK_RM
+                                    .HDATA_NO = m_JyuNew.Bd(SearchCnt).HDATA_NO
+                                    .SIRSK_CD = m_JyuNew.Bd(SearchCnt).SIRSK_CD
+                                    .SIRSK_RM = m_JyuNew.Bd(SearchCnt).SIRSK_RM
                                 End With
 
                             Case Else
@@ -190,18 +190,18 @@ Partial Public Class OrderInputForm
                 End If
 #End Region
 
-            Next SerchCnt
+            Next SearchCnt
 
             '仕入先で同時発注を行う場合
-            For SerchCnt = 0 To m_JyuNew.Bd.Count - 1
+            For SearchCnt = 0 To m_JyuNew.Bd.Count - 1
                 ' A supplier already tied to a linked purchase order, or already listed, is not
                 ' added again, so _sameSlipSuppliers holds each supplier code once.
-                If m_JyuNew.Bd(SerchCnt).DelChk = False Then
-                    If Trim(CStr(m_JyuNew.Bd(SerchCnt).SIRSK_CD)) <> "" Then
+                If m_JyuNew.Bd(SearchCnt).DelChk = False Then
+                    If Trim(CStr(m_JyuNew.Bd(SearchCnt).SIRSK_CD)) <> "" Then
                         chkFl = False
                         '既に画面でかぶっていないか確認
                         For i = 1 To m_DoujiEditHtu.Length - 1
-                            If m_DoujiEditHtu(i).SIRSK_CD = m_JyuNew.Bd(SerchCnt).SIRSK_CD Then
+                            If m_DoujiEditHtu(i).SIRSK_CD = m_JyuNew.Bd(SearchCnt).SIRSK_CD Then
                                 chkFl = True
                                 Exit For
                             End If
@@ -210,7 +210,7 @@ Partial Public Class OrderInputForm
                             chkFl = False
                             '既に入力されている受注時同時発注情報でかぶっていないか
                             For i = 1 To _sameSlipSuppliers.Length - 1
-                                If _sameSlipSuppliers(i).SIRSK_CD = Trim(CStr(m_JyuNew.Bd(SerchCnt).SIRSK_CD)) Then
+                                If _sameSlipSuppliers(i).SIRSK_CD = Trim(CStr(m_JyuNew.Bd(SearchCnt).SIRSK_CD)) Then
                                     chkFl = True
                                     Exit For
                                 End If
@@ -220,8 +220,8 @@ Partial Public Class OrderInputForm
                                 i = _sameSlipSuppliers.Length
                                 ReDim Preserve _sameSlipSuppliers(i)
                                 With _sameSlipSuppliers(i)
-                                    .SIRSK_CD = Trim(CStr(m_JyuNew.Bd(SerchCnt).SIRSK_CD))
-                                    .SIRSK_RM = Trim(CStr(m_JyuNew.Bd(SerchCnt).SIRSK_RM))
+                                    .SIRSK_CD = Trim(CStr(m_JyuNew.Bd(SearchCnt).SIRSK_CD))
+                                    .SIRSK_RM = Trim(CStr(m_JyuNew.Bd(SearchCnt).SIRSK_RM))
                                 End With
 
                             End If
@@ -252,8 +252,8 @@ Partial Public Class OrderInputForm
                         Dim chkBdFl As Boolean = False
                         If TmpTotalByZeirit(i).ZEIRIT <> 0 Then
                             '更新前の消費税明細に、同じ課税コードと税率のものがあるか確認
-                            For SerchCnt = 0 To m_TaxLineOldData.Count - 1
-                                TmpBd = m_TaxLineOldData(SerchCnt)
+                            For SearchCnt = 0 To m_TaxLineOldData.Count - 1
+                                TmpBd = m_TaxLineOldData(SearchCnt)
                                 ' A matching old tax line is reused with its JMEI_SEQ kept, so the
                                 ' stored row is updated instead of being deleted and added again.
                                 If TmpBd.KAZEI_CD = TmpTotalByZeirit(i).KAZEI_CD AndAlso TmpBd.ZEIRIT = TmpTotalByZeirit(i).ZEIRIT Then
@@ -318,9 +318,9 @@ Partial Public Class OrderInputForm
                 For i = 0 To m_TaxLineOldData.Count - 1
                     Dim chkBdFl As Boolean = True
                     Dim dNextBd As CLS_D06_Jyu.gtypJyuBd = m_TaxLineOldData.Item(i)
-                    For SerchCnt = 0 To m_JyuNew.Bd.Count - 1
+                    For SearchCnt = 0 To m_JyuNew.Bd.Count - 1
                         '同じ明細連番の明細が存在するか確認
-                        If dNextBd.JMEI_SEQ = m_JyuNew.Bd(SerchCnt).JMEI_SEQ Then
+                        If dNextBd.JMEI_SEQ = m_JyuNew.Bd(SearchCnt).JMEI_SEQ Then
                             chkBdFl = False
                             Exit For
                         End If
