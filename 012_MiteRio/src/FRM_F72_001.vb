@@ -75,7 +75,7 @@ Public Class FRM_F72_001
 
     End Sub
 
-    Private Sub FRM_M21_001_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub FRM_F72_001_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Dim ErrMsg As String = ""
         Dim Temp As String = ""
         Dim iTemp As Integer = 0
