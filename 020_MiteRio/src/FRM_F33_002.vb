@@ -82,7 +82,7 @@ Public Class FRM_F33_002
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub btnOk_Click(sender As Object, e As EventArgs) Handles btnClose.Click
+    Private Sub btnClose_Click(sender As Object, e As EventArgs) Handles btnClose.Click
 
         Dim strErrMsg As String = ""
 
@@ -114,7 +114,7 @@ Public Class FRM_F33_002
             ' These keys reach the form before the focused control because KeyPreview is True.
             Case Keys.Escape
                 '閉じる
-                btnOk_Click(Nothing, Nothing)
+                btnClose_Click(Nothing, Nothing)
                 e.Handled = True
             Case Keys.F1
                 '表示
