@@ -109,7 +109,7 @@ Public Class FRM_F33_002
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub FRM_FK02_001_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
+    Private Sub FRM_F33_002_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         Select Case e.KeyCode
             ' These keys reach the form before the focused control because KeyPreview is True.
             Case Keys.Escape
