@@ -2141,7 +2141,7 @@ m_8:
     ''' <summary>
     ''' If To is set and earlier than From, To is raised to From; an empty To stays empty.
     ''' </summary>
-    Private Sub txtDenYmdFr_Validated(sender As Object, e As System.EventArgs) Handles txtChgYmdFr.Validated
+    Private Sub txtChgYmdFr_Validated(sender As Object, e As System.EventArgs) Handles txtChgYmdFr.Validated
         Dim ctl1 As Ctl_GcColorDate
         Dim ctl2 As Ctl_GcColorDate
 
