@@ -1089,7 +1089,7 @@ Public Class FRM_M02_002
 
     End Sub
 
-    Private Sub FRM_M021_001_AfterBgwKick(ByRef sender As Object) Handles Me.AfterBgwKick
+    Private Sub FRM_M02_002_AfterBgwKick(ByRef sender As Object) Handles Me.AfterBgwKick
 
         Dim strMsg As String = String.Empty
         Dim i As Integer
