@@ -1161,7 +1161,7 @@ Public Class FRM_DL62_001
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub txtJyuYmdFr_Validated(sender As System.Object, e As System.EventArgs) Handles txtDenYmdFr.Validated, txtChgYmdFr.Validated
+    Private Sub txtDenYmdFr_Validated(sender As System.Object, e As System.EventArgs) Handles txtDenYmdFr.Validated, txtChgYmdFr.Validated
 
         Dim fromText As Ctl_GcColorDate
         Dim toText As Ctl_GcColorDate
