@@ -663,7 +663,7 @@ Partial Public Class FRM_M58_001
     ''' <remarks>
     '''   工種コードボックスのKeyDownイベント
     ''' </remarks>
-    Private Sub txtHinBnrCd_KeyDown(sender As Object, e As KeyEventArgs) Handles txtKousuCd.KeyDown
+    Private Sub txtKousuCd_KeyDown(sender As Object, e As KeyEventArgs) Handles txtKousuCd.KeyDown
 
         ' Throws if the sender is not a Ctl_GcCdBox.
         Dim clsCdBox As Ctl_GcCdBox = CType(sender, Ctl_GcCdBox)
