@@ -674,7 +674,7 @@ Partial Public Class FRM_M58_001
 
     End Sub
 
-    Private Sub txtHinBnrCd_SansyoSelected(ByRef sender As Object, Cd As String) Handles txtKousuCd.SansyoSelected
+    Private Sub txtKousuCd_SansyoSelected(ByRef sender As Object, Cd As String) Handles txtKousuCd.SansyoSelected
 
         Dim clsCdBox As Ctl_GcCdBox = CType(sender, Ctl_GcCdBox)
 
