@@ -793,7 +793,7 @@ Public Class FRM_M55_001
         End Select
     End Sub
 
-    Private Sub txtJigyouCd_KeyDown(sender As Object, e As KeyEventArgs) Handles txtItiranNum.KeyDownArrow, txtItiranMstCd.KeyDown, txtItiranStr.KeyDown, txtItiranNum.KeyDown
+    Private Sub txtItiran_KeyDown(sender As Object, e As KeyEventArgs) Handles txtItiranNum.KeyDownArrow, txtItiranMstCd.KeyDown, txtItiranStr.KeyDown, txtItiranNum.KeyDown
         Dim myErrMsg As String = ""
 
         Try
