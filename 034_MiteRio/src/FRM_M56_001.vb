@@ -997,7 +997,7 @@ btnF9.Enter, btnF10.Enter, btnF11.Enter, btnF12.Enter
                 lblSetumei.Text = ""
         End Select
     End Sub
-    Private Sub txtJigyouCd_KeyDown(sender As Object, e As KeyEventArgs) Handles txtItiranNum.KeyDown, txtItiranNum.KeyDownArrow
+    Private Sub txtItiranNum_KeyDown(sender As Object, e As KeyEventArgs) Handles txtItiranNum.KeyDown, txtItiranNum.KeyDownArrow
         FncItiranKeyDown(sender, e)
 
     End Sub
