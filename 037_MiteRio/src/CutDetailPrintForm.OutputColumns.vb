@@ -121,7 +121,7 @@ Partial Public Class CutDetailPrintForm
 
     End Sub
 
-    Private Sub txtCaseSurFr_Validated(sender As Object, e As EventArgs) Handles txtJurFr.Validated
+    Private Sub txtJurFr_Validated(sender As Object, e As EventArgs) Handles txtJurFr.Validated
 
         ' An empty From leaves To as it is. An empty To takes From's value. Values are compared
         ' numerically, but the Text is copied so the display format carries over.
