@@ -136,7 +136,7 @@ Partial Public Class CutDetailPrintForm
 
     End Sub
 
-    Private Sub txtSurFr_Validated(sender As Object, e As EventArgs) Handles txtInsuFr.Validated
+    Private Sub txtInsuFr_Validated(sender As Object, e As EventArgs) Handles txtInsuFr.Validated
         ' Same rule as the case quantity: empty From does nothing, and an empty or smaller To
         ' takes From.
         If txtInsuFr.Value Is Nothing Then Return
