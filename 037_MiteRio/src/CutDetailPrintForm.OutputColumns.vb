@@ -137,7 +137,7 @@ Partial Public Class CutDetailPrintForm
     End Sub
 
     Private Sub txtInsuFr_Validated(sender As Object, e As EventArgs) Handles txtInsuFr.Validated
-        ' Same rule as the case quantity: empty From does nothing, and an empty or smaller To
+        ' Same rule as the weight: empty From does nothing, and an empty or smaller To
         ' takes From.
         If txtInsuFr.Value Is Nothing Then Return
 
