@@ -1461,17 +1461,17 @@ Module MDL_F03_001
     Private Function CheckDecimalPointValue(ByVal PI_chkVal As String, ByVal PI_KoumokuNm As String, ByVal PI_Row As Integer, ByVal PI_HinCd As String, ByRef PO_ErrMsg As String) As Integer
         Const THIS_METHOD_NAME As String = "CheckDecimalPointValue"
         Dim intResult As Integer = C_ERR
-        Dim decimal1 As Integer = 0
+        Dim dotIndex As Integer = 0
         Dim strbld As New System.Text.StringBuilder()
         Dim dectmp2 As Decimal
         Try
             ' The count is the number of characters after the first "." and includes trailing
             ' zeros. For example, "12.340" counts 3.
-            decimal1 = PI_chkVal.IndexOf(".")
-            If decimal1 = -1 Then
+            dotIndex = PI_chkVal.IndexOf(".")
+            If dotIndex = -1 Then
                 dectmp2 = 0
-            ElseIf decimal1 > -1 Then
-                Dim settmp As String = PI_chkVal.Substring(decimal1 + 1)
+            ElseIf dotIndex > -1 Then
+                Dim settmp As String = PI_chkVal.Substring(dotIndex + 1)
                 dectmp2 = settmp.Length
             End If
             Select Case PI_KoumokuNm
