@@ -1463,56 +1463,56 @@ Module MDL_F03_001
         Dim intResult As Integer = C_ERR
         Dim dotIndex As Integer = 0
         Dim strbld As New System.Text.StringBuilder()
-        Dim dectmp2 As Decimal
+        Dim decimalDigits As Decimal
         Try
             ' The count is the number of characters after the first "." and includes trailing
             ' zeros. For example, "12.340" counts 3.
             dotIndex = PI_chkVal.IndexOf(".")
             If dotIndex = -1 Then
-                dectmp2 = 0
+                decimalDigits = 0
             ElseIf dotIndex > -1 Then
                 Dim settmp As String = PI_chkVal.Substring(dotIndex + 1)
-                dectmp2 = settmp.Length
+                decimalDigits = settmp.Length
             End If
             Select Case PI_KoumokuNm
                 Case "TANKA"
-                    If dectmp2 > gKetaTANKA_SYOSU_DISP Then
+                    If decimalDigits > gKetaTANKA_SYOSU_DISP Then
                         AddToImpErrLst(PI_Row + 1, "商品コードﾞ「" & PI_HinCd & "」は単価が小数点以下" & gKetaTANKA_SYOSU_DISP & "桁を超えているため、インポートできません。")
                         ' The value -50 tells the caller the error has already been logged. C_OK
                         ' means within limits, and C_ERR is returned only after an exception.
                         Return -50
                     End If
                 Case "INSU"
-                    If dectmp2 > gKetaSUR_SYOSU_DISP Then
+                    If decimalDigits > gKetaSUR_SYOSU_DISP Then
                         AddToImpErrLst(PI_Row + 1, "商品コードﾞ「" & PI_HinCd & "」は員数が小数点以下" & gKetaSUR_SYOSU_DISP & "桁を超えているため、インポートできません。")
                         Return -50
                     End If
                 Case "JUR"
-                    If dectmp2 > gKetaJUR_SYOSU_DISP Then
+                    If decimalDigits > gKetaJUR_SYOSU_DISP Then
                         AddToImpErrLst(PI_Row + 1, "商品コードﾞ「" & PI_HinCd & "」は重量が小数点以下" & gKetaJUR_SYOSU_DISP & "桁を超えているため、インポートできません。")
                         Return -50
                     End If
                 Case "SUNPOU_1"
                     ' Sizes allow at most 2 decimals, matching the 999999.99 upper limit.
-                    If dectmp2 > 2 Then
+                    If decimalDigits > 2 Then
                         '小数点ケタ数超過
                         AddToImpErrLst(PI_Row + 1, "商品コードﾞ「" & PI_HinCd & "」は寸法１が" & CStr(999999.99) & "を超えているため、取込できません。")
                         Return -50
                     End If
                 Case "SUNPOU_2"
-                    If dectmp2 > 2 Then
+                    If decimalDigits > 2 Then
                         '小数点ケタ数超過
                         AddToImpErrLst(PI_Row + 1, "商品コードﾞ「" & PI_HinCd & "」は寸法２が" & CStr(999999.99) & "を超えているため、取込できません。")
                         Return -50
                     End If
                 Case "SUNPOU_3"
-                    If dectmp2 > 2 Then
+                    If decimalDigits > 2 Then
                         '小数点ケタ数超過
                         AddToImpErrLst(PI_Row + 1, "商品コードﾞ「" & PI_HinCd & "」は寸法３が" & CStr(999999.99) & "を超えているため、取込できません。")
                         Return -50
                     End If
                 Case "SUNPOU_4"
-                    If dectmp2 > 2 Then
+                    If decimalDigits > 2 Then
                         '小数点ケタ数超過
                         AddToImpErrLst(PI_Row + 1, "商品コードﾞ「" & PI_HinCd & "」は長さが" & CStr(999999.99) & "を超えているため、取込できません。")
                         Return -50
