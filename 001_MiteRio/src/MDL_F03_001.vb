@@ -1471,8 +1471,8 @@ Module MDL_F03_001
             If dotIndex = -1 Then
                 decimalDigits = 0
             ElseIf dotIndex > -1 Then
-                Dim settmp As String = PI_chkVal.Substring(dotIndex + 1)
-                decimalDigits = settmp.Length
+                Dim fractionText As String = PI_chkVal.Substring(dotIndex + 1)
+                decimalDigits = fractionText.Length
             End If
             Select Case PI_KoumokuNm
                 Case "TANKA"
