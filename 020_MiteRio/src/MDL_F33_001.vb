@@ -301,7 +301,7 @@ Module MDL_F33_001
         Dim iRtn As Integer = -255
         Dim strBui As New StringBuilder
         Dim ds As New DataSet
-        Dim World_LotInfo1 As New R33_LotInfo
+        Dim lotInfo As New R33_LotInfo
         Try
             PO_ErrMsg = ""
 
@@ -356,17 +356,17 @@ Module MDL_F33_001
                 With ds.Tables(0).Rows(iLoopCnt)
                     ' Reset on each pass so no field carries over from the previous row into the
                     ' next copy added to the list.
-                    World_LotInfo1.Initialize()
-                    World_LotInfo1.LOT_RENBAN = .Item("LOT_RENBAN")
-                    World_LotInfo1.LOT_NO = .Item("LOT_NO")
-                    World_LotInfo1.SUNPOU = MakeSunpouMoji(ds.Tables(0).Rows(iLoopCnt))
-                    World_LotInfo1.LOT_SUR_GENTANKA = .Item("LOT_SUR_GENTANKA")
-                    World_LotInfo1.LOT_JUR_GENTANKA = .Item("LOT_JUR_GENTANKA")
-                    World_LotInfo1.BIKOU = .Item("BIKOU")
-                    World_LotInfo1.LOT_IN_YMD = .Item("LOT_IN_YMD")
-                    World_LotInfo1.KIKAKU = .Item("KIKAKU")
-                    World_LotInfo1.MILL_NO = .Item("MILL_NO")
-                    PO_ListLotInfo.Add(World_LotInfo1)
+                    lotInfo.Initialize()
+                    lotInfo.LOT_RENBAN = .Item("LOT_RENBAN")
+                    lotInfo.LOT_NO = .Item("LOT_NO")
+                    lotInfo.SUNPOU = MakeSunpouMoji(ds.Tables(0).Rows(iLoopCnt))
+                    lotInfo.LOT_SUR_GENTANKA = .Item("LOT_SUR_GENTANKA")
+                    lotInfo.LOT_JUR_GENTANKA = .Item("LOT_JUR_GENTANKA")
+                    lotInfo.BIKOU = .Item("BIKOU")
+                    lotInfo.LOT_IN_YMD = .Item("LOT_IN_YMD")
+                    lotInfo.KIKAKU = .Item("KIKAKU")
+                    lotInfo.MILL_NO = .Item("MILL_NO")
+                    PO_ListLotInfo.Add(lotInfo)
                 End With
             Next
 
