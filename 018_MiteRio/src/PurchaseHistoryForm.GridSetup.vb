@@ -161,7 +161,7 @@ Partial Public Class PurchaseHistoryForm
                 ' the FieldId enumeration, whose member names become .Nm.
                 For i = 0 To 27
 
-                    With m_SpdInfo.Fld(CType(i, Integer))
+                    With m_SpdInfo.Fld(i)
 
                         .Initialize()
 
@@ -424,7 +424,7 @@ Partial Public Class PurchaseHistoryForm
                         colIdx = colIdx + 1
                     End If
 
-                    With m_SpdInfo.Fld(CType(i, Integer))
+                    With m_SpdInfo.Fld(i)
 
                         .Initialize()
                         .Nm = CType(i, FieldId).ToString
@@ -456,8 +456,8 @@ Partial Public Class PurchaseHistoryForm
 
                     ' The hidden columns widen only ColCnt_All, so ColCnt_Dsp still marks
                     ' where the visible part ends.
-                    If m_SpdInfo.Fld(CType(i, Integer)).Retu + 1 > m_SpdInfo.ColCnt_All Then _
-                        m_SpdInfo.ColCnt_All = m_SpdInfo.Fld(CType(i, Integer)).Retu + 1
+                    If m_SpdInfo.Fld(i).Retu + 1 > m_SpdInfo.ColCnt_All Then _
+                        m_SpdInfo.ColCnt_All = m_SpdInfo.Fld(i).Retu + 1
 
                 Next 'i
 
