@@ -294,7 +294,7 @@ Partial Public Class FRM_DR01_001
         ' non-zero with PO_ErrMsg set.
         SetSpdFromList = -255
         Dim yyy_Cut_Kbn As Boolean = False
-        Dim yyy_LOSS_FL_Val As Boolean = False
+        Dim blnLossFl As Boolean = False
 
         Try
             PO_ErrMsg = ""
@@ -317,11 +317,11 @@ Partial Public Class FRM_DR01_001
                     ' The check box is on only for Sittyu; every other loss-flag value shows
                     ' unchecked.
                     If PI_Bd(imax).LOSS_FL = FKDef.genmMitLossFl.Sittyu Then
-                        yyy_LOSS_FL_Val = True
+                        blnLossFl = True
                     Else
-                        yyy_LOSS_FL_Val = False
+                        blnLossFl = False
                     End If
-                    SpdComm.SetCellValue_Boolean(spd1_Main, dndx + .Fld(fldId.LOSS_FL).Dan, .Fld(fldId.LOSS_FL).Retu, CBool(yyy_LOSS_FL_Val))
+                    SpdComm.SetCellValue_Boolean(spd1_Main, dndx + .Fld(fldId.LOSS_FL).Dan, .Fld(fldId.LOSS_FL).Retu, CBool(blnLossFl))
                     SpdComm.SetCellValue_String(spd1_Main, dndx + .Fld(fldId.CUT_KBN).Dan, .Fld(fldId.CUT_KBN).Retu, PI_Bd(imax).CUT_KBN)
                     ' Checked only for JyutyuZumi. yyy_Cut_Kbn holds the JYU_SUMI_FL state here.
                     If PI_Bd(imax).JYU_SUMI_FL = FKDef.genmJyuSumiFl.JyutyuZumi Then
