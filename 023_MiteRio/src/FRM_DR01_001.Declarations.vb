@@ -293,7 +293,7 @@ Partial Public Class FRM_DR01_001
         ' Stays -255 unless the end is reached, so a resize failure or an exception returns
         ' non-zero with PO_ErrMsg set.
         SetSpdFromList = -255
-        Dim yyy_Cut_Kbn As Boolean = False
+        Dim blnJyuSumiFl As Boolean = False
         Dim blnLossFl As Boolean = False
 
         Try
@@ -323,13 +323,13 @@ Partial Public Class FRM_DR01_001
                     End If
                     SpdComm.SetCellValue_Boolean(spd1_Main, dndx + .Fld(fldId.LOSS_FL).Dan, .Fld(fldId.LOSS_FL).Retu, CBool(blnLossFl))
                     SpdComm.SetCellValue_String(spd1_Main, dndx + .Fld(fldId.CUT_KBN).Dan, .Fld(fldId.CUT_KBN).Retu, PI_Bd(imax).CUT_KBN)
-                    ' Checked only for JyutyuZumi. yyy_Cut_Kbn holds the JYU_SUMI_FL state here.
+                    ' Checked only for JyutyuZumi.
                     If PI_Bd(imax).JYU_SUMI_FL = FKDef.genmJyuSumiFl.JyutyuZumi Then
-                        yyy_Cut_Kbn = True
+                        blnJyuSumiFl = True
                     Else
-                        yyy_Cut_Kbn = False
+                        blnJyuSumiFl = False
                     End If
-                    SpdComm.SetCellValue_Boolean(spd1_Main, dndx + .Fld(fldId.JYU_SUMI_FL).Dan, .Fld(fldId.JYU_SUMI_FL).Retu, CBool(yyy_Cut_Kbn))
+                    SpdComm.SetCellValue_Boolean(spd1_Main, dndx + .Fld(fldId.JYU_SUMI_FL).Dan, .Fld(fldId.JYU_SUMI_FL).Retu, CBool(blnJyuSumiFl))
                     SpdComm.SetCellValue_String(spd1_Main, dndx + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu, PI_Bd(imax).HIN_CD)
                     SpdComm.SetCellValue_String(spd1_Main, dndx + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu, PI_Bd(imax).HIN_NM1)
                     SpdComm.SetCellValue_String(spd1_Main, dndx + .Fld(fldId.KIKAKU).Dan, .Fld(fldId.KIKAKU).Retu, PI_Bd(imax).KIKAKU)
