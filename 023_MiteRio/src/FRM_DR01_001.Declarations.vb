@@ -321,7 +321,7 @@ Partial Public Class FRM_DR01_001
                     Else
                         blnLossFl = False
                     End If
-                    SpdComm.SetCellValue_Boolean(spd1_Main, dndx + .Fld(fldId.LOSS_FL).Dan, .Fld(fldId.LOSS_FL).Retu, CBool(blnLossFl))
+                    SpdComm.SetCellValue_Boolean(spd1_Main, dndx + .Fld(fldId.LOSS_FL).Dan, .Fld(fldId.LOSS_FL).Retu, blnLossFl)
                     SpdComm.SetCellValue_String(spd1_Main, dndx + .Fld(fldId.CUT_KBN).Dan, .Fld(fldId.CUT_KBN).Retu, PI_Bd(imax).CUT_KBN)
                     ' Checked only for JyutyuZumi.
                     If PI_Bd(imax).JYU_SUMI_FL = FKDef.genmJyuSumiFl.JyutyuZumi Then
@@ -329,7 +329,7 @@ Partial Public Class FRM_DR01_001
                     Else
                         blnJyuSumiFl = False
                     End If
-                    SpdComm.SetCellValue_Boolean(spd1_Main, dndx + .Fld(fldId.JYU_SUMI_FL).Dan, .Fld(fldId.JYU_SUMI_FL).Retu, CBool(blnJyuSumiFl))
+                    SpdComm.SetCellValue_Boolean(spd1_Main, dndx + .Fld(fldId.JYU_SUMI_FL).Dan, .Fld(fldId.JYU_SUMI_FL).Retu, blnJyuSumiFl)
                     SpdComm.SetCellValue_String(spd1_Main, dndx + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu, PI_Bd(imax).HIN_CD)
                     SpdComm.SetCellValue_String(spd1_Main, dndx + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu, PI_Bd(imax).HIN_NM1)
                     SpdComm.SetCellValue_String(spd1_Main, dndx + .Fld(fldId.KIKAKU).Dan, .Fld(fldId.KIKAKU).Retu, PI_Bd(imax).KIKAKU)
