@@ -537,7 +537,7 @@ Public Class DueDateConversion
             strSql = "DELETE FROM M80_KIJITU "
             strSql = strSql & "WHERE "
 
-            strSql = strSql & " KIJITU_MAE = '" & FncEscSql(CType(PI_KijituMae, String)) & "' AND "
+            strSql = strSql & " KIJITU_MAE = '" & FncEscSql(PI_KijituMae) & "' AND "
             strSql = strSql & " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
             'トランザクション処理フラグがたっている場合はトランザクション開始
