@@ -487,7 +487,7 @@ Module MDL_DL01_001
 
             'トランザクション開始
             rtn = gcnnMain.BeginTrans
-            If rtn <> 0 Then
+            If rtn <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Function
             End If
@@ -582,7 +582,7 @@ Module MDL_DL01_001
 
             'トランザクション開始
             rtn = gcnnMain.BeginTrans
-            If rtn <> 0 Then
+            If rtn <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Function
             End If
