@@ -942,11 +942,11 @@ Module MDL_LS04_001
                     sql.AppendLine("'" & gstrInpMan & "' ")
                     sql.AppendLine(")")
                     intResult = gcnnMain.RunSql(sql.ToString, 0)
-                    If Not intResult = 0 Then
+                    If Not intResult = Com01Def.Com01Err.Ok Then
                         PO_ErrMsg = "運用設定マスタの追加に失敗しました。"
                         Exit Try
                     End If
-                ElseIf Not intResult = 0 Then
+                ElseIf Not intResult = Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "運用設定マスタの更新に失敗しました。"
                     Exit Try
                 End If
