@@ -1000,7 +1000,7 @@ Module CutDetailReport
         Dim _RetFunc As Integer = -255
         Dim _ret As Integer
         Dim _sq As New System.Text.StringBuilder
-        Dim _msg As Com01Def.Com01Err
+        Dim _rtn As Com01Def.Com01Err
         Dim _ds As DataSet = Nothing
         Dim _key As New List(Of String)
         Dim _lbl As New List(Of String)
@@ -1038,8 +1038,8 @@ Module CutDetailReport
             ' UPDLOCK on all LZ63 rows of the company lasts until the surrounding transaction
             ' ends. This method starts none, so the lock only serializes concurrent saves when the
             ' caller runs it inside one. The rows read are discarded.
-            _msg = FK01.gcnnMain.ExecuteAdapter(_sq.ToString, _ds, "")
-            If _msg < 0 Then
+            _rtn = FK01.gcnnMain.ExecuteAdapter(_sq.ToString, _ds, "")
+            If _rtn < 0 Then
                 PO_ErrMsg = "運用設定マスタのロックに失敗しました。"
                 Exit Try
             End If
@@ -1293,11 +1293,11 @@ Module CutDetailReport
                 _sq.AppendLine(" TAN_CD = '' AND ")
                 _sq.AppendLine(" PG_ID = 'LZ63' AND ")
                 _sq.AppendLine(" KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
-                _msg = FK01.gcnnMain.RunSql(_sq.ToString, _intRow)
+                _rtn = FK01.gcnnMain.RunSql(_sq.ToString, _intRow)
                 ' When the UPDATE succeeds without touching exactly one row, the key is inserted
                 ' instead. The INSERT sets no TAN_CD, so later UPDATEs find the row only if that
                 ' column defaults to ''.
-                If _msg = Com01Def.Com01Err.Ok And Not _intRow = 1 Then
+                If _rtn = Com01Def.Com01Err.Ok And Not _intRow = 1 Then
                     _sq.Length = 0
                     _sq.AppendLine("INSERT INTO C15_UNYO ")
                     _sq.AppendLine("(")
@@ -1318,12 +1318,12 @@ Module CutDetailReport
                     _sq.AppendLine("'" & FK01.gstrInpMan & "' ")
                     _sq.AppendLine(")")
 
-                    _msg = FK01.gcnnMain.RunSql(_sq.ToString, 0)
-                    If Not _msg = 0 Then
+                    _rtn = FK01.gcnnMain.RunSql(_sq.ToString, 0)
+                    If Not _rtn = 0 Then
                         PO_ErrMsg = "運用設定マスタの追加に失敗しました。"
                         Exit Try
                     End If
-                ElseIf Not _msg = 0 Then
+                ElseIf Not _rtn = 0 Then
                     PO_ErrMsg = "運用設定マスタの更新に失敗しました。"
                     Exit Try
                 End If
