@@ -1319,11 +1319,11 @@ Module CutDetailReport
                     _sq.AppendLine(")")
 
                     _rtn = FK01.gcnnMain.RunSql(_sq.ToString, 0)
-                    If Not _rtn = 0 Then
+                    If Not _rtn = Com01Def.Com01Err.Ok Then
                         PO_ErrMsg = "運用設定マスタの追加に失敗しました。"
                         Exit Try
                     End If
-                ElseIf Not _rtn = 0 Then
+                ElseIf Not _rtn = Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "運用設定マスタの更新に失敗しました。"
                     Exit Try
                 End If
