@@ -49,7 +49,7 @@ Partial Public Class CutSlipSearchForm
     '詳細表示
     Private Sub DenpyoHyouji()
         Dim sErrMsg As String = ""
-        Dim nefs As Integer
+        Dim nFncRtn As Integer
         Dim strTgtDataNo As String = ""
         Dim strExePathFile As String = ""
         Dim strExeParam As String = ""
@@ -92,18 +92,18 @@ Partial Public Class CutSlipSearchForm
             End If
 
             '現在表示中の可能性のある画面をすべて前面に出す(特に自画面を前面に出す)
-            nefs = FK01.FK01_FncToTopGamen(Me.Handle, sErrMsg)
-            If nefs < 0 Then
+            nFncRtn = FK01.FK01_FncToTopGamen(Me.Handle, sErrMsg)
+            If nFncRtn < 0 Then
                 'エラーメッセージセットずみ
                 Exit Sub
             End If
 
             '起動PGﾃｰﾌﾞﾙへの書込み(開いたPG(表示PG)を記録する)
-            nefs = FK01.FK01_FncEntry_PGID(C_URIDSP_PGID, tehai_ri_kb, tehai_ri_nm, sErrMsg, False)
+            nFncRtn = FK01.FK01_FncEntry_PGID(C_URIDSP_PGID, tehai_ri_kb, tehai_ri_nm, sErrMsg, False)
             ' A positive code means another terminal already runs the program named in
             ' tehai_ri_nm. A negative code leaves the message in sErrMsg.
-            If nefs <> 0 Then
-                If nefs > 0 Then
+            If nFncRtn <> 0 Then
+                If nFncRtn > 0 Then
                     sErrMsg = "他の端末で 『" & tehai_ri_nm & "』 が起動されているため、" & vbCrLf &
                                   "この端末で 『切断参照』 を起動することはできません。"
                 End If
@@ -141,7 +141,7 @@ Partial Public Class CutSlipSearchForm
             ' disabled at the top, is enabled again and any message is shown.
             If Not bEnableTrue Then
                 'エラーの時は画面を有効にする
-                nefs = FK01.FK01_FncToTopGamen(Me.Handle, "")
+                nFncRtn = FK01.FK01_FncToTopGamen(Me.Handle, "")
                 Me.Enabled = True
 
                 'エラーメッセージがあれば表示する
@@ -153,8 +153,8 @@ Partial Public Class CutSlipSearchForm
                 End If
                 '起動PGテーブルからのデータ削除
                 If bStartSuc AndAlso Not bFinish Then
-                    nefs = FK01.FK01_FncClear_PGID(C_URIDSP_PGID, sErrMsg)
-                    If nefs <> 0 Then
+                    nFncRtn = FK01.FK01_FncClear_PGID(C_URIDSP_PGID, sErrMsg)
+                    If nFncRtn <> 0 Then
                         MessageBox.Show(sErrMsg,
                                     C_GAMEN_NAME,
                                     MessageBoxButtons.OK,
@@ -415,7 +415,7 @@ Partial Public Class CutSlipSearchForm
                                   ByVal PI_SyoriNm As String,
                                   ByRef PO_ErrMsg As String) As Integer
         Dim nRtn As Integer = -255
-        Dim nefs As Integer
+        Dim nFncRtn As Integer
         Dim nhWnd As IntPtr
 
         Try
@@ -425,15 +425,15 @@ Partial Public Class CutSlipSearchForm
             ' that window is brought to the front and the user must close it and press OK, or
             ' cancel.
             Do
-                nefs = FK01.FK01_FncCheckHyojiPG(PI_TargetPgId, nhWnd, PO_ErrMsg)
-                Select Case nefs
+                nFncRtn = FK01.FK01_FncCheckHyojiPG(PI_TargetPgId, nhWnd, PO_ErrMsg)
+                Select Case nFncRtn
                     Case 0
                         Exit Do
 
                     Case 15
                         '表示中の画面を前面に出す
-                        nefs = FK01.FK01_FncToTopGamen(nhWnd, PO_ErrMsg)
-                        If nefs < 0 Then
+                        nFncRtn = FK01.FK01_FncToTopGamen(nhWnd, PO_ErrMsg)
+                        If nFncRtn < 0 Then
                             'エラー
                             Return nRtn
                         End If
@@ -472,7 +472,7 @@ Partial Public Class CutSlipSearchForm
         ' The return is 0 when a row with a non-zero HWND exists for this PG id, terminal and
         ' company, 15 when there is none, and -255 on error with PO_ErrMsg set.
         Dim nRtn As Integer = -255
-        Dim nefs As Com01Def.Com01Err       '関数応答値
+        Dim nFncRtn As Com01Def.Com01Err       '関数応答値
         Dim sSql As String
         Dim dsPG As DataSet = Nothing                        'レコードセット
 
@@ -498,8 +498,8 @@ Partial Public Class CutSlipSearchForm
             sSql = sSql & " KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
             dsPG = New DataSet()
-            nefs = FK01.gcnnMain.ExecuteAdapter(sSql, dsPG, "")
-            Select Case nefs
+            nFncRtn = FK01.gcnnMain.ExecuteAdapter(sSql, dsPG, "")
+            Select Case nFncRtn
                 Case Com01Def.Com01Err.Ok
                 '取得成功
 
