@@ -600,7 +600,7 @@ Module MDL_LZ31_001
     Public Function GetTanaData(ByRef PO_ErrMsg As String) As Integer
 
         Dim SqlStr As New StringBuilder
-        Dim commit As Com01Def.Com01Err
+        Dim comRtn As Com01Def.Com01Err
 
         Dim I_Ret As Integer = -255        'Return用
         Dim Ds_Tana As New DataSet         '棚卸データ
@@ -619,14 +619,14 @@ Module MDL_LZ31_001
 
             ' The result is held as Com01Def.Com01Err, so that Inv can be told apart from other
             ' non-zero results.
-            commit = gcnnMain.ExecuteAdapter(SqlStr.ToString, Ds_Tana, "")
-            If commit < 0 Then
+            comRtn = gcnnMain.ExecuteAdapter(SqlStr.ToString, Ds_Tana, "")
+            If comRtn < 0 Then
                 PO_ErrMsg = "棚卸データの読み込みに失敗しました(通常商品)"
                 Exit Try
-            ElseIf commit <> 0 Then
+            ElseIf comRtn <> 0 Then
                 ' Inv is reported with code 15 and no message. Callers must check the code, not
                 ' PO_ErrMsg.
-                If commit = Com01Def.Com01Err.Inv Then
+                If comRtn = Com01Def.Com01Err.Inv Then
                     I_Ret = 15
                     Exit Try
                 Else
