@@ -849,7 +849,7 @@ Module MDL_LZ15_001
 
         Try
             'オブジェクト変数に格納する
-            m_Joken.Initiarize()
+            m_Joken.Initialize()
             m_Joken.Tuiseki = enmTuiseki.Trace_FE
 
             m_dtUri = New DataTable

@@ -30,7 +30,7 @@ Module MDL_LZ15_Main
         Public TorihikiCd As String
         Public LotRenban As Integer
 
-        Public Sub Initiarize()
+        Public Sub Initialize()
             Tuiseki = enmTuiseki.Trace_F
             HinCd = ""
             SoukoCd = ""

@@ -56,7 +56,7 @@ Public Class LZ15Tests
 
     ''' <summary>FRM_LZ15_001.FncSetJoken と同じ条件(品名・倉庫・LotNo・取引先、伝票は全て)</summary>
     Private Shared Sub SetJoken(ByVal PI_Tuiseki As MDL_LZ15_Main.enmTuiseki, ByVal PI_TorihikiCd As String, ByVal PI_LotNo As String)
-        MDL_LZ15_Main.m_Joken.Initiarize()
+        MDL_LZ15_Main.m_Joken.Initialize()
         MDL_LZ15_Main.m_Joken.Tuiseki = PI_Tuiseki
         MDL_LZ15_Main.m_Joken.HinCd = "TLZ15HIN"
         MDL_LZ15_Main.m_Joken.SoukoCd = "Z15"
