@@ -260,7 +260,7 @@ Partial Public Class FRM_LZ15_001
 
             If txtLotNo.Text <> "" Then
 
-                Dim ret As Integer = MDL_LZ15_001.SeeKLotRenban(txtLotNo.Text.Trim, lotList, strErrMsg, 0)
+                Dim ret As Integer = MDL_LZ15_001.SeekLotRenban(txtLotNo.Text.Trim, lotList, strErrMsg, 0)
 
                 If ret = 0 Then
 

@@ -11,7 +11,7 @@ Public Class FRM_LZ15_002
 
             'LOT情報取得
             Call ListLotInfo.Clear()
-            Call MDL_LZ15_001.SeeKLotRenban(PI_LotNo, ListLotInfo, ErrMsg, PI_LotRenban)
+            Call MDL_LZ15_001.SeekLotRenban(PI_LotNo, ListLotInfo, ErrMsg, PI_LotRenban)
 
         Catch ex As Exception
             ' Frame 0 of a new stack trace is this constructor, so the message names New, not the

@@ -1088,7 +1088,7 @@ Module MDL_LZ15_001
     End Function
 
     'FORMの選択ボックスを探した時のSQL部
-    Public Function SeeKLotRenban(ByVal PI_LOT_No As String _
+    Public Function SeekLotRenban(ByVal PI_LOT_No As String _
                     , ByRef PO_LotInfoLst As List(Of MDL_LZ15_Main.LotInfo) _
                     , ByRef PO_ErrMsg As String _
                     , Optional ByVal PI_LotRenban As Integer = 0) _

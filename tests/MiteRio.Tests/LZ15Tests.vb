@@ -93,7 +93,7 @@ Public Class LZ15Tests
     <Fact>
     Public Sub Lot_number_finds_its_lot_info()
         Dim lst As New List(Of MDL_LZ15_Main.LotInfo), msg As String = ""
-        Assert.True(MDL_LZ15_001.SeeKLotRenban("TLZ15B", lst, msg) = 0, msg)
+        Assert.True(MDL_LZ15_001.SeekLotRenban("TLZ15B", lst, msg) = 0, msg)
         Assert.Equal(1, lst.Count)
         Assert.Equal(991502, lst(0).LOT_RENBAN)
         Assert.Equal("仕入", lst(0).DEN_BNR_NM)
@@ -103,7 +103,7 @@ Public Class LZ15Tests
     <Fact>
     Public Sub An_unknown_lot_number_gives_no_data()
         Dim lst As New List(Of MDL_LZ15_Main.LotInfo), msg As String = ""
-        Assert.Equal(15, MDL_LZ15_001.SeeKLotRenban("TLZ15X", lst, msg))
+        Assert.Equal(15, MDL_LZ15_001.SeekLotRenban("TLZ15X", lst, msg))
         Assert.Empty(lst)
     End Sub
 
