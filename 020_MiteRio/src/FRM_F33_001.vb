@@ -416,7 +416,7 @@ Public Class FRM_F33_001
             End With
 
             'lot連番の検索
-            If SeeKLotRenban(dataLst, intMode, MyErMsg) <> 0 Then
+            If SeekLotRenban(dataLst, intMode, MyErMsg) <> 0 Then
                 ' On failure the message is left in MyErMsg for Finally to show.
                 Exit Sub
             End If

@@ -4,7 +4,7 @@ Imports FKCom.FKCom10
 Module MDL_F33_001
 
     ''' <summary>
-    ''' Search conditions read by SeeKLotRenban. Set them before calling it, because the function
+    ''' Search conditions read by SeekLotRenban. Set them before calling it, because the function
     ''' takes no search arguments of its own.
     ''' </summary>
     Public m_F33_SearchJoken As F33_SearchJoken
@@ -67,7 +67,7 @@ Module MDL_F33_001
 #Region "LOT検索"
 
     ''' <summary>
-    ''' Tells the caller how to read the list that SeeKLotRenban filled: one full lot record, or
+    ''' Tells the caller how to read the list that SeekLotRenban filled: one full lot record, or
     ''' summary rows to choose from.
     ''' </summary>
     Enum F33_DataType As Integer
@@ -79,7 +79,7 @@ Module MDL_F33_001
     ''' or GetOneLot's code on failure, with PO_ErrMsg set. Results are appended to PO_ListLotInfo,
     ''' which must already exist and is never cleared here. PO_DataType is set only on success.
     ''' </summary>
-    Public Function SeeKLotRenban(ByRef PO_ListLotInfo As List(Of R33_LotInfo), ByRef PO_DataType As F33_DataType, ByRef PO_ErrMsg As String) As Integer
+    Public Function SeekLotRenban(ByRef PO_ListLotInfo As List(Of R33_LotInfo), ByRef PO_DataType As F33_DataType, ByRef PO_ErrMsg As String) As Integer
         Dim strBui As New StringBuilder
         Dim ComErrSts As Com01Def.Com01Err
         Dim ds As New DataSet

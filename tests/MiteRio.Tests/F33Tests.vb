@@ -39,7 +39,7 @@ Public Class F33Tests
             .SoukoCd = PI_SoukoCd
             .HinCd = ""
         End With
-        Dim rtn As Integer = MDL_F33_001.SeeKLotRenban(lst, PO_Type, PO_Msg)
+        Dim rtn As Integer = MDL_F33_001.SeekLotRenban(lst, PO_Type, PO_Msg)
         If rtn <> 0 Then lst = Nothing
         Return lst
     End Function
@@ -75,7 +75,7 @@ Public Class F33Tests
         Dim lst As New List(Of MDL_F33_001.R33_LotInfo)
         MDL_F33_001.m_F33_SearchJoken.Initialize()
         MDL_F33_001.m_F33_SearchJoken.LotNoAimai = "TF33ZZ"
-        Assert.Equal(15, MDL_F33_001.SeeKLotRenban(lst, typ, msg))
+        Assert.Equal(15, MDL_F33_001.SeekLotRenban(lst, typ, msg))
         Assert.Equal("検索条件に一致するLOTありません", msg)
     End Sub
 
