@@ -170,8 +170,8 @@ Public Class FRM_F33_002
             MDL_F33_Main.m_frmSyori.SetBarValue(1, 0, 0)
 
             'LOT情報変更データの取得
-            lngRet = MDL_F33_001.GrtLotRireki(lngLotRenban, dsData, PO_ErrMsg)
-            ' Any nonzero result other than 15 returns -255 with the message set by GrtLotRireki.
+            lngRet = MDL_F33_001.GetLotRireki(lngLotRenban, dsData, PO_ErrMsg)
+            ' Any nonzero result other than 15 returns -255 with the message set by GetLotRireki.
             If lngRet <> 0 Then
                 If lngRet = 15 Then
                     lngFn = 15

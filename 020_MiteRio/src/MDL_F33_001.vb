@@ -503,7 +503,7 @@ Module MDL_F33_001
     ''' <param name="PO_ds">データセット</param>
     ''' <returns> 0:正常終了、-255：異常終了、15：該当レコードなし</returns>
     ''' <remarks></remarks>
-    Public Function GrtLotRireki(ByVal PI_Lotrenban As Integer, ByRef PO_ds As DataSet, ByRef PO_ErrMsg As String) As Integer
+    Public Function GetLotRireki(ByVal PI_Lotrenban As Integer, ByRef PO_ds As DataSet, ByRef PO_ErrMsg As String) As Integer
         ' Rows come back newest maintenance first. When the adapter reports Inv, the function
         ' returns 15 and PO_ds is not assigned. Other failures return -255 with PO_ErrMsg left
         ' empty.

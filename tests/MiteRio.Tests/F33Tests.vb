@@ -105,7 +105,7 @@ Public Class F33Tests
         Assert.Equal(200D, Search("TF33B", "T332", typ, msg)(0).LOT_SUR_GENTANKA)
 
         Dim ds As DataSet = Nothing
-        Assert.True(MDL_F33_001.GrtLotRireki(993301, ds, msg) = 0, msg)
+        Assert.True(MDL_F33_001.GetLotRireki(993301, ds, msg) = 0, msg)
         Assert.Equal(1, ds.Tables(0).Rows.Count)
         With ds.Tables(0).Rows(0)
             Assert.Equal("SS400-2", CStr(.Item("KIKAKU")))
@@ -116,7 +116,7 @@ Public Class F33Tests
         End With
         '他のLOTには履歴なし
         ds = Nothing
-        Assert.Equal(15, MDL_F33_001.GrtLotRireki(993302, ds, msg))
+        Assert.Equal(15, MDL_F33_001.GetLotRireki(993302, ds, msg))
     End Sub
 
     <Fact>
