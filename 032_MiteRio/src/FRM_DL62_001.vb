@@ -636,7 +636,7 @@ Public Class FRM_DL62_001
                     sunpouVal(1) = CDec(dr("K_SUNPOU_2"))
                     sunpouVal(2) = CDec(dr("K_SUNPOU_3"))
                     ' The grid joins with " * " and plain Decimal text, while the label uses "*"
-                    ' and Formt_DecToString. The grid and the label can therefore show the same
+                    ' and Format_DecToString. The grid and the label can therefore show the same
                     ' size differently. For example, 10, 0, 5 shows "10 * 5" here.
                     For i As Integer = 0 To 2
                         If sunpouDsp <> "" Then
@@ -649,7 +649,7 @@ Public Class FRM_DL62_001
                     Next
                     .Cells(intCnt, enmCol.Sunpou).Text = sunpouDsp
                     '長さ
-                    .Cells(intCnt, enmCol.Nagasa).Text = Formt_DecToString(CDec(dr("K_SUNPOU_4")), MDL_DL62_Main.m_Joken.SunpouInjiDecZero, 2)
+                    .Cells(intCnt, enmCol.Nagasa).Text = Format_DecToString(CDec(dr("K_SUNPOU_4")), MDL_DL62_Main.m_Joken.SunpouInjiDecZero, 2)
                     '入力担当者略名
                     .Cells(intCnt, enmCol.InpmnRm).Text = dr("INPMAN_RM").ToString
 
@@ -942,10 +942,10 @@ Public Class FRM_DL62_001
                 For i As Integer = 0 To 2
                     If sunpouDsp <> "" Then
                         If sunpouVal(i) <> 0 Then
-                            sunpouDsp &= "*" & Formt_DecToString(sunpouVal(i), MDL_DL62_Main.m_Joken.SunpouInjiDecZero, 2)
+                            sunpouDsp &= "*" & Format_DecToString(sunpouVal(i), MDL_DL62_Main.m_Joken.SunpouInjiDecZero, 2)
                         End If
                     Else
-                        If sunpouVal(i) <> 0 Then sunpouDsp &= Formt_DecToString(sunpouVal(i), MDL_DL62_Main.m_Joken.SunpouInjiDecZero, 2)
+                        If sunpouVal(i) <> 0 Then sunpouDsp &= Format_DecToString(sunpouVal(i), MDL_DL62_Main.m_Joken.SunpouInjiDecZero, 2)
                     End If
                 Next
                 '完成品
@@ -956,7 +956,7 @@ Public Class FRM_DL62_001
                 '完成品長さ
                 If CDec(MDL_DL62_Main.m_dtPrintOn.Rows(intCnt)("HD_SUNPOU_4")) <> 0 Then
                     CType(Doc.GetObject("ob_KANSEIHIN_NAGASA"), bpac.IObject).Text =
-                        Formt_DecToString(CDec(MDL_DL62_Main.m_dtPrintOn.Rows(intCnt)("HD_SUNPOU_4")), MDL_DL62_Main.m_Joken.SunpouInjiDecZero, 2)
+                        Format_DecToString(CDec(MDL_DL62_Main.m_dtPrintOn.Rows(intCnt)("HD_SUNPOU_4")), MDL_DL62_Main.m_Joken.SunpouInjiDecZero, 2)
                 Else
                     CType(Doc.GetObject("ob_KANSEIHIN_NAGASA"), bpac.IObject).Text = ""
                 End If
@@ -969,7 +969,7 @@ Public Class FRM_DL62_001
                 If CDec(MDL_DL62_Main.m_dtPrintOn.Rows(intCnt)("JYU_INSU")) <> 0 Then
                     CType(Doc.GetObject("ob_INSU_TITLE"), bpac.IObject).Text = "員数"
                     CType(Doc.GetObject("ob_JYU_INSU"), bpac.IObject).Text =
-                        Formt_DecToString(CDec(MDL_DL62_Main.m_dtPrintOn.Rows(intCnt)("JYU_INSU")), MDL_DL62_Main.m_Joken.SurInjiDecZero, FK01.gKetaSUR_SYOSU_DISP)
+                        Format_DecToString(CDec(MDL_DL62_Main.m_dtPrintOn.Rows(intCnt)("JYU_INSU")), MDL_DL62_Main.m_Joken.SurInjiDecZero, FK01.gKetaSUR_SYOSU_DISP)
                 Else
                     CType(Doc.GetObject("ob_JYU_INSU"), bpac.IObject).Text = ""
                 End If
@@ -985,10 +985,10 @@ Public Class FRM_DL62_001
                 For i As Integer = 0 To 2
                     If kSunpouDsp <> "" Then
                         If kSunpouVal(i) <> 0 Then
-                            kSunpouDsp &= "*" & Formt_DecToString(kSunpouVal(i), MDL_DL62_Main.m_Joken.SunpouInjiDecZero, 2)
+                            kSunpouDsp &= "*" & Format_DecToString(kSunpouVal(i), MDL_DL62_Main.m_Joken.SunpouInjiDecZero, 2)
                         End If
                     Else
-                        If kSunpouVal(i) <> 0 Then kSunpouDsp &= Formt_DecToString(kSunpouVal(i), MDL_DL62_Main.m_Joken.SunpouInjiDecZero, 2)
+                        If kSunpouVal(i) <> 0 Then kSunpouDsp &= Format_DecToString(kSunpouVal(i), MDL_DL62_Main.m_Joken.SunpouInjiDecZero, 2)
                     End If
                 Next
 
@@ -1002,7 +1002,7 @@ Public Class FRM_DL62_001
                 '長さ
                 If CDec(MDL_DL62_Main.m_dtPrintOn.Rows(intCnt)("K_SUNPOU_4")) <> 0 Then
                     CType(Doc.GetObject("ob_K_NAGASA"), bpac.IObject).Text =
-                        Formt_DecToString(CDec(MDL_DL62_Main.m_dtPrintOn.Rows(intCnt)("K_SUNPOU_4")), MDL_DL62_Main.m_Joken.SunpouInjiDecZero, 2)
+                        Format_DecToString(CDec(MDL_DL62_Main.m_dtPrintOn.Rows(intCnt)("K_SUNPOU_4")), MDL_DL62_Main.m_Joken.SunpouInjiDecZero, 2)
                 Else
                     CType(Doc.GetObject("ob_K_NAGASA"), bpac.IObject).Text = ""
                 End If
@@ -1010,7 +1010,7 @@ Public Class FRM_DL62_001
                 '個数単位
                 If CDec(MDL_DL62_Main.m_dtPrintOn.Rows(intCnt)("K_INSU")) <> 0 Then
                     CType(Doc.GetObject("ob_K_INSU_TANI"), bpac.IObject).Text =
-                        Formt_DecToString(CDec(MDL_DL62_Main.m_dtPrintOn.Rows(intCnt)("K_INSU")), MDL_DL62_Main.m_Joken.SurInjiDecZero, FK01.gKetaSUR_SYOSU_DISP) & CStr(MDL_DL62_Main.m_dtPrintOn.Rows(intCnt)("TANI_NM")).Trim
+                        Format_DecToString(CDec(MDL_DL62_Main.m_dtPrintOn.Rows(intCnt)("K_INSU")), MDL_DL62_Main.m_Joken.SurInjiDecZero, FK01.gKetaSUR_SYOSU_DISP) & CStr(MDL_DL62_Main.m_dtPrintOn.Rows(intCnt)("TANI_NM")).Trim
                 Else
                     CType(Doc.GetObject("ob_K_INSU_TANI"), bpac.IObject).Text = ""
                 End If
@@ -1068,23 +1068,23 @@ Public Class FRM_DL62_001
     ''' <param name="PI_unyoSettei">運用設定端数桁設定パラメータ</param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Private Function Formt_DecToString(ByVal PI_DecValue As Decimal, ByVal PI_injiSettei As ProductionLabelModule.enmInjiDecimalZero, ByVal PI_unyoSettei As Integer) As String
+    Private Function Format_DecToString(ByVal PI_DecValue As Decimal, ByVal PI_injiSettei As ProductionLabelModule.enmInjiDecimalZero, ByVal PI_unyoSettei As Integer) As String
 
         ' Zero and Space pick between the two Com06 digit routines. Any other setting falls
         ' through to the global digit switch below.
         Select Case PI_injiSettei
             Case ProductionLabelModule.enmInjiDecimalZero.Zero
-                Formt_DecToString = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(PI_DecValue.ToString, PI_unyoSettei))
+                Format_DecToString = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(PI_DecValue.ToString, PI_unyoSettei))
             Case ProductionLabelModule.enmInjiDecimalZero.Space
-                Formt_DecToString = Com06.ToCurrency(Com06.ToEffectiveDigit(PI_DecValue.ToString, PI_unyoSettei))
+                Format_DecToString = Com06.ToCurrency(Com06.ToEffectiveDigit(PI_DecValue.ToString, PI_unyoSettei))
             Case Else
                 If FK01.gKetaSUR_SYOSU_DISP = 0 Then
-                    Formt_DecToString = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(PI_DecValue.ToString, PI_unyoSettei))
+                    Format_DecToString = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(PI_DecValue.ToString, PI_unyoSettei))
                 Else
                     ' This branch depends on the global gKetaSUR_SYOSU_DISP, not on PI_unyoSettei.
                     ' It strips trailing zeros and then a bare point, so 12.50 becomes 12.5 and
                     ' 12.00 becomes 12.
-                    Formt_DecToString = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(PI_DecValue.ToString, PI_unyoSettei)).TrimEnd("0"c).TrimEnd("."c)
+                    Format_DecToString = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(PI_DecValue.ToString, PI_unyoSettei)).TrimEnd("0"c).TrimEnd("."c)
                 End If
         End Select
 
