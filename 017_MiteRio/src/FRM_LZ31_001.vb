@@ -551,7 +551,7 @@ Public Class FRM_LZ31_001
 
             If m_Joken.Tyohyo = MDL_LZ31_001.TyohyoSyu.TanaMaeList Then
                 If m_Joken.LotFl = genmLotFl.Normal Then
-                    intRtn = GetTanaMae_LotFl_Nomal(m_ds, strErrMsg)    '■■■_t'６０．棚卸前リスト_通常
+                    intRtn = GetTanaMae_LotFl_Normal(m_ds, strErrMsg)    '■■■_t'６０．棚卸前リスト_通常
                     If intRtn < 0 Then Exit Try
 
                 Else

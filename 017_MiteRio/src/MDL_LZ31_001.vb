@@ -80,7 +80,7 @@ Module MDL_LZ31_001
     ''' dimensions, from gunyZAIKO_KAISI_YMD through TanaYmd, leaving out the count's own adjustment
     ''' entries.
     ''' </summary>
-    Public Function GetTanaMae_LotFl_Nomal(ByRef PO_ds As DataSet,
+    Public Function GetTanaMae_LotFl_Normal(ByRef PO_ds As DataSet,
                                             ByRef PO_ErrMsg As String) As Integer
         Dim SqlStr As New StringBuilder
         Dim I_Ret As Integer = -255

@@ -42,7 +42,7 @@ Public Class LZ31Tests
     <Fact>
     Public Sub GetTanaMae_sums_stock_up_to_the_count_date_without_the_count_adjustment()
         Dim ds As New DataSet, msg As String = ""
-        Assert.True(MDL_LZ31_001.GetTanaMae_LotFl_Nomal(ds, msg) = 0, msg)
+        Assert.True(MDL_LZ31_001.GetTanaMae_LotFl_Normal(ds, msg) = 0, msg)
         Dim dt As DataTable = ds.Tables(0)
         Assert.Equal(2, dt.Rows.Count)
         Assert.Equal("LZ31HINA", CStr(dt.Rows(0)("HIN_CD")))
