@@ -575,7 +575,7 @@ Public Class FRM_LZ31_001
                 End Select
 
                 If m_Joken.LotFl = genmLotFl.Normal Then
-                    intRtn = GetTanaAto_LotFl_Nomal(m_ds, strErrMsg)    '■■■_t'６２．棚卸リスト_通常
+                    intRtn = GetTanaAto_LotFl_Normal(m_ds, strErrMsg)    '■■■_t'６２．棚卸リスト_通常
                     If intRtn < 0 Then Exit Try
                 Else
                     intRtn = GetTanaAto_LotFl_Lot(m_ds, strErrMsg)      '■■■_t'６３．棚卸リスト_LOT

@@ -248,7 +248,7 @@ Module MDL_LZ31_001
     ''' adjustments. SAI sums only the 713 entries on TanaYmd. CYO is JIT minus SAI. For example,
     ''' JIT_SUR 95 with SAI_SUR -5 gives CYO_SUR 100.
     ''' </summary>
-    Public Function GetTanaAto_LotFl_Nomal(ByRef PO_ds As DataSet,
+    Public Function GetTanaAto_LotFl_Normal(ByRef PO_ds As DataSet,
                                            ByRef PO_ErrMsg As String) As Integer
         Dim SqlStr As New StringBuilder
         Dim I_Ret As Integer = -255

@@ -55,7 +55,7 @@ Public Class LZ31Tests
     <Fact>
     Public Sub GetTanaAto_shows_counted_stock_and_difference()
         Dim ds As New DataSet, msg As String = ""
-        Assert.True(MDL_LZ31_001.GetTanaAto_LotFl_Nomal(ds, msg) = 0, msg)
+        Assert.True(MDL_LZ31_001.GetTanaAto_LotFl_Normal(ds, msg) = 0, msg)
         Dim dt As DataTable = ds.Tables(0)
         Assert.Equal(2, dt.Rows.Count)
         Assert.Equal("LZ31HINA", CStr(dt.Rows(0)("HIN_CD")))
@@ -70,7 +70,7 @@ Public Class LZ31Tests
     Public Sub GetTanaAto_with_Jogai_Sur0_keeps_only_rows_with_a_difference()
         MDL_LZ31_Main.m_Joken.Jogai_Sur0 = True
         Dim ds As New DataSet, msg As String = ""
-        Assert.True(MDL_LZ31_001.GetTanaAto_LotFl_Nomal(ds, msg) = 0, msg)
+        Assert.True(MDL_LZ31_001.GetTanaAto_LotFl_Normal(ds, msg) = 0, msg)
         Dim dt As DataTable = ds.Tables(0)
         Assert.Equal(1, dt.Rows.Count)
         Assert.Equal("LZ31HINA", CStr(dt.Rows(0)("HIN_CD")))
