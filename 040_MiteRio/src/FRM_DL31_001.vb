@@ -603,7 +603,7 @@ Public Class FRM_DL31_001
 
                     .Cells(intRow, enmCol.Sunpou).Text = strSunpou
 
-                    .Cells(intRow, enmCol.Nagasa).Text = Formt_DecToString(CDec(drRow.Item("NAGASA")), m_Joken.SunpouInjiDecZero, 2)
+                    .Cells(intRow, enmCol.Nagasa).Text = Format_DecToString(CDec(drRow.Item("NAGASA")), m_Joken.SunpouInjiDecZero, 2)
                     .Cells(intRow, enmCol.LotNo).Text = drRow.Item("LOT_NO").ToString()
                     .Cells(intRow, enmCol.InpmnRm).Text = drRow.Item("INPMAN_RM").ToString()
 
@@ -894,19 +894,19 @@ Public Class FRM_DL31_001
                     ' On the label, a zero length, quantity or weight prints as blank. The grid
                     ' shows a zero length in its formatted form.
                     If CDec(.Item("NAGASA")) <> 0 Then
-                        lbl.GetObject("objNagasa").Text = Formt_DecToString(CDec(.Item("NAGASA")), m_Joken.SunpouInjiDecZero, 2)
+                        lbl.GetObject("objNagasa").Text = Format_DecToString(CDec(.Item("NAGASA")), m_Joken.SunpouInjiDecZero, 2)
                     Else
                         lbl.GetObject("objNagasa").Text = ""
                     End If
 
                     If CDec(.Item("INSU")) <> 0 Then
-                        lbl.GetObject("objSur").Text = Formt_DecToString(CDec(.Item("INSU")), m_Joken.SurInjiDecZero, gKetaSUR_SYOSU_DISP)
+                        lbl.GetObject("objSur").Text = Format_DecToString(CDec(.Item("INSU")), m_Joken.SurInjiDecZero, gKetaSUR_SYOSU_DISP)
                     Else
                         lbl.GetObject("objSur").Text = ""
                     End If
 
                     If CDec(.Item("JUR")) <> 0 Then
-                        lbl.GetObject("objJur").Text = Formt_DecToString(CDec(.Item("JUR")), m_Joken.JurInjiDecZero, gKetaJUR_SYOSU_DISP)
+                        lbl.GetObject("objJur").Text = Format_DecToString(CDec(.Item("JUR")), m_Joken.JurInjiDecZero, gKetaJUR_SYOSU_DISP)
                     Else
                         lbl.GetObject("objJur").Text = ""
                     End If
@@ -945,7 +945,7 @@ Public Class FRM_DL31_001
 
     End Function
 
-    Private Function Formt_DecToString(ByVal PI_DecValue As Decimal, ByVal PI_injiSettei As SlipQueryModule.enmInjiDecimalZero, ByVal PI_unyoSettei As Integer) As String
+    Private Function Format_DecToString(ByVal PI_DecValue As Decimal, ByVal PI_injiSettei As SlipQueryModule.enmInjiDecimalZero, ByVal PI_unyoSettei As Integer) As String
 
         Select Case PI_injiSettei
             Case SlipQueryModule.enmInjiDecimalZero.Zero
