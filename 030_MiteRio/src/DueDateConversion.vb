@@ -328,20 +328,20 @@ Public Class DueDateConversion
             strSql = strSql & ") VALUES ("
 
             strSql = strSql & "'" & FK01.gstrKaiCd & "', "
-            strSql = strSql & "'" & FncEscSql(CType(PI_AddStruct.KIJITU_MAE, String)) & "', "
-            strSql = strSql & "'" & FncEscSql(CType(PI_AddStruct.KIJITU_ATO, String)) & "', "
-            If CType(PI_AddStruct.TRK_YMD, String) <> "" Then
-                strSql = strSql & "'" & FncEscSql(CType(PI_AddStruct.TRK_YMD, String)) & "', "
+            strSql = strSql & "'" & FncEscSql(PI_AddStruct.KIJITU_MAE) & "', "
+            strSql = strSql & "'" & FncEscSql(PI_AddStruct.KIJITU_ATO) & "', "
+            If PI_AddStruct.TRK_YMD <> "" Then
+                strSql = strSql & "'" & FncEscSql(PI_AddStruct.TRK_YMD) & "', "
             Else
                 strSql = strSql & " '" & FK01.gcnnMain.GetSvrTime(False) & "', "
             End If
 
-            If CType(PI_AddStruct.MNT_YMD, String) <> "" Then
-                strSql = strSql & "'" & FncEscSql(CType(PI_AddStruct.MNT_YMD, String)) & "', "
+            If PI_AddStruct.MNT_YMD <> "" Then
+                strSql = strSql & "'" & FncEscSql(PI_AddStruct.MNT_YMD) & "', "
             Else
                 strSql = strSql & " '" & FK01.gcnnMain.GetSvrTime(False) & "', "
             End If
-            strSql = strSql & "'" & FncEscSql(CType(PI_AddStruct.INPMAN, String)) & "', "
+            strSql = strSql & "'" & FncEscSql(PI_AddStruct.INPMAN) & "', "
             strSql = strSql & "0 "
             strSql = strSql & ") "
 
@@ -441,21 +441,21 @@ Public Class DueDateConversion
 
             strSql = ""
             strSql = "UPDATE M80_KIJITU SET "
-            strSql = strSql & " KIJITU_ATO = '" & FncEscSql(CType(PI_UpdStruct.KIJITU_ATO, String)) & "', "
+            strSql = strSql & " KIJITU_ATO = '" & FncEscSql(PI_UpdStruct.KIJITU_ATO) & "', "
 
-            If CType(PI_UpdStruct.MNT_YMD, String) <> "" Then
-                strSql = strSql & " MNT_YMD = '" & FncEscSql(CType(PI_UpdStruct.MNT_YMD, String)) & "', "
+            If PI_UpdStruct.MNT_YMD <> "" Then
+                strSql = strSql & " MNT_YMD = '" & FncEscSql(PI_UpdStruct.MNT_YMD) & "', "
             Else
                 strSql = strSql & " MNT_YMD = '" & FK01.gcnnMain.GetSvrTime(False) & "',"
             End If
 
-            strSql = strSql & " INPMAN = '" & FncEscSql(CType(PI_UpdStruct.INPMAN, String)) & "', "
+            strSql = strSql & " INPMAN = '" & FncEscSql(PI_UpdStruct.INPMAN) & "', "
             ' Each update raises the counter. For example, two clients both read CNTER 3. The
             ' first update makes it 4, so the second client's lock check fails with -100.
             strSql = strSql & " CNTER = (CNTER + 1) "
 
             strSql = strSql & "WHERE "
-            strSql = strSql & " KIJITU_MAE = '" & FncEscSql(CType(PI_UpdStruct.KIJITU_MAE, String)) & "' AND "
+            strSql = strSql & " KIJITU_MAE = '" & FncEscSql(PI_UpdStruct.KIJITU_MAE) & "' AND "
             strSql = strSql & " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
             'トランザクション処理フラグがたっている場合はトランザクション開始
