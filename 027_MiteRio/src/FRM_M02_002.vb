@@ -1107,7 +1107,7 @@ Public Class FRM_M02_002
                 Else
                     Me.m_BgKick.IsKickOk = False
                     Me.m_BgKick.IsEntryOk = False
-                    i = FK01_FncClear_PGID(CStr(Me.m_BgKick.TagerPdId), strMsg)
+                    i = FK01_FncClear_PGID(Me.m_BgKick.TagerPdId, strMsg)
                     If Not CINT_RET_EXIST.Equals(i) Then
                         MessageBox.Show(strMsg, CSTR_MSGBOX_TITLE,
                                         MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
