@@ -21,7 +21,6 @@ Public Class FRM_M55_001
     Public Enum enmCol
         ''' <summary>
         ''' The values are grid column indexes and must match ColumnCount 8 in SetSpdDefine.
-        ''' btnSetAllRate uses 0, 2 and 5 directly.
         ''' </summary>
         HenkoFlg = 0    '変更フラグ
         DelBtn = 1      '削除
@@ -1548,11 +1547,11 @@ Public Class FRM_M55_001
                 '各行数分回す
                 For spdRowCnt = 0 To .RowCount - 1
                     '商品コードが入力されていれば
-                    If .Cells(spdRowCnt, 2).Text <> "" Then
+                    If .Cells(spdRowCnt, enmCol.HinCd).Text <> "" Then
                         '単価、単価掛率右の単価掛率に更新
-                        .Cells(spdRowCnt, 5).Value = txtSirskRate.Value
+                        .Cells(spdRowCnt, enmCol.KakeRate).Value = txtSirskRate.Value
                         '変更フラグON
-                        .Cells(spdRowCnt, 0).Value = 1
+                        .Cells(spdRowCnt, enmCol.HenkoFlg).Value = 1
                         '更新行色変更
                         .RowHeader.Rows(spdRowCnt).BackColor = FK01.gcolorChangeRow
                     End If
