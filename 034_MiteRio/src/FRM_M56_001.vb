@@ -294,10 +294,10 @@ Public Class FRM_M56_001
                 '売上数量以降の列はすべて入力可とする
                 SpdComm.SetCellState(spdMeisai.ActiveSheet, PI_FirstRow, enmCol.ToSur, PI_LastRow, spdMeisai.ActiveSheet.ColumnCount - 1, SpdComm.genmCellState.Editable_NoSkip)
 
-                ' Whether ToSur stays editable is decided from the Cnter column (4) of the first
+                ' Whether ToSur stays editable is decided from the Cnter column of the first
                 ' row in the range. A value of "-1" marks a row not yet saved, whose quantity may
                 ' still be typed.
-                If spdMeisai.ActiveSheet.Cells(PI_FirstRow, 4).Text = "-1" Then
+                If spdMeisai.ActiveSheet.Cells(PI_FirstRow, enmCol.Cnter).Text = "-1" Then
                 Else
                     'データのある行のTo数量を選択不可とする
                     SpdComm.SetCellState(spdMeisai.ActiveSheet, PI_FirstRow, enmCol.ToSur, PI_LastRow, enmCol.ToSur, SpdComm.genmCellState.UnEditable_Skip)
@@ -908,10 +908,10 @@ Public Class FRM_M56_001
         If PI_Row = 0 Then
             strSretuminan = ""
         Else
-            strSretuminan = spdMeisai.ActiveSheet.Cells(PI_Row - 1, 2).Text
+            strSretuminan = spdMeisai.ActiveSheet.Cells(PI_Row - 1, enmCol.ToSur).Text
         End If
 
-        strTsuuka = spdMeisai.ActiveSheet.Cells(PI_Row, 2).Text
+        strTsuuka = spdMeisai.ActiveSheet.Cells(PI_Row, enmCol.ToSur).Text
 
         strTaniNm = ""
 
@@ -1838,10 +1838,10 @@ btnF9.Enter, btnF10.Enter, btnF11.Enter, btnF12.Enter
                 Case "P"
                     m_tankaKbn = "P"
                     ' The quantity header follows the unit type, pieces or weight.
-                    spdMeisai.ActiveSheet.ColumnHeader.Cells(0, 2).Text = "売上員数"
+                    spdMeisai.ActiveSheet.ColumnHeader.Cells(0, enmCol.ToSur).Text = "売上員数"
                 Case "K"
                     m_tankaKbn = "K"
-                    spdMeisai.ActiveSheet.ColumnHeader.Cells(0, 2).Text = "売上重量"
+                    spdMeisai.ActiveSheet.ColumnHeader.Cells(0, enmCol.ToSur).Text = "売上重量"
             End Select
 
             ''数量別単価テーブルの該当データを取得し、セットする
