@@ -294,7 +294,7 @@ Public Class FRM_MR32_001
 
                 'ヘッダー設定
                 For intR As Integer = 0 To .RowCount - 1
-                    .RowHeader.Cells(intR, 0).Text = .Cells(intR, 1).Text
+                    .RowHeader.Cells(intR, 0).Text = .Cells(intR, enmCol.FieldKm).Text
                 Next
 
                 '非表示列設定
