@@ -293,7 +293,7 @@ Public Class FRM_M02_002
             spdMain.SelectionBlockOptions = SelectionBlockOptions.None
             '行選択モード禁止
             spdMain.ActiveSheet.ReferenceStyle = FarPoint.Win.Spread.Model.ReferenceStyle.R1C1
-            spdMain.ActiveSheet.Columns(0).Locked = True
+            spdMain.ActiveSheet.Columns(enmCol.DelBtn).Locked = True
             With spdMain.ActiveSheet.Models.Selection
                 .SelectionPolicy = Model.SelectionPolicy.Single   '選択されている行が一行だけに制限
                 .SelectionUnit = Model.SelectionUnit.Cell    'セル選択モード
@@ -399,7 +399,7 @@ Public Class FRM_M02_002
 
             With spdMain.ActiveSheet
                 ' Column 0 is left out of the lock below, so a checked box can still be unchecked.
-                If CBool(.Cells(PI_Row, 0).Value) = True Then
+                If CBool(.Cells(PI_Row, enmCol.DelBtn).Value) = True Then
 
                     'スタイル設定（編集不可、スキップ）
                     SpdComm.SetCellState(spdMain.ActiveSheet, PI_Row, 1, PI_Row _
@@ -755,7 +755,7 @@ Public Class FRM_M02_002
                 .RowCount = m_hanbData.Count
                 If .RowCount <> 0 Then
                     ' Only the last row gets the checkbox style. Other rows have no delete box.
-                    .Cells(.RowCount - 1, 0).StyleName = C_STYLENAME_DELCHK
+                    .Cells(.RowCount - 1, enmCol.DelBtn).StyleName = C_STYLENAME_DELCHK
                     .Cells(0, 1, .RowCount - 1, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT
                     For rowIdx As Integer = 0 To m_hanbData.Count - 1
                         .Cells(rowIdx, enmCol.SetlYmd).Text = Trim(m_hanbData(rowIdx).SETL_YMD)
@@ -797,8 +797,8 @@ Public Class FRM_M02_002
                 ' checkbox style, so the user cannot toggle any box here. SetLineBackColor below
                 ' then draws that row in the deleted-row colour.
                 If .RowCount <> 0 Then
-                    .Cells(.RowCount - 1, 0).Value = CINT_DELFLG_ON
-                    .Cells(.RowCount - 1, 0).Locked = True
+                    .Cells(.RowCount - 1, enmCol.DelBtn).Value = CINT_DELFLG_ON
+                    .Cells(.RowCount - 1, enmCol.DelBtn).Locked = True
                 End If
             End With
 
@@ -916,7 +916,7 @@ Public Class FRM_M02_002
                 For intIdx As Integer = 0 To .RowCount - 1
                     ' CBool of an empty value is False, so rows without a delete box are never
                     ' sent to FncDelete.
-                    If CBool(.Cells(intIdx, 0).Value) = True Then
+                    If CBool(.Cells(intIdx, enmCol.DelBtn).Value) = True Then
                         '論理削除
                         If MDL_M02_Main.m_clsHanbNdo.FncDelete(.Cells(intIdx, enmCol.SetlYmd).Text _
                                                                 , True, msg, m_kaisyaCd) < 0 Then Exit Sub
