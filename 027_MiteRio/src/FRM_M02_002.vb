@@ -24,7 +24,7 @@ Public Class FRM_M02_002
     '各列の列番号
     Enum enmCol As Integer
         ''' <summary>
-        ''' Values are the sheet's column indexes. The designer headers and the literals 16, 17 and
+        ''' Values are the sheet's column indexes. The designer headers and the literals 16 and
         ''' 18 in this class depend on this order.
         ''' </summary>
         DelBtn = 0
@@ -320,7 +320,7 @@ Public Class FRM_M02_002
                 .ColumnCount = 18
                 .RowCount = 0
                 ' Column 17 only carries each row's CNTER value and is hidden from the user.
-                .Columns(17).Visible = False
+                .Columns(enmCol.Cnter).Visible = False
             End With
 
             SetSpdDefine = 0
