@@ -75,8 +75,8 @@ Public Class FRM_LZ31_001
     'スプレッドのカラムのインデックスを列挙
     Private Enum enmCol
         ''' <summary>
-        ''' Must follow the column order set in the designer. ShowData also uses the raw indexes 3,
-        ''' 4, 7 and 11 to 15.
+        ''' Must follow the column order set in the designer. ShowData also uses the raw indexes 3
+        ''' and 4 in its cell styles.
         ''' </summary>
         HinCd = 0
         HinNm1 = 1
@@ -635,29 +635,29 @@ Public Class FRM_LZ31_001
                 ' The pre-count list hides differences, actual count and remarks (columns 11 to
                 ' 15).
                 If m_Joken.Tyohyo = MDL_LZ31_001.TyohyoSyu.TanaMaeList Then
-                    .Columns(13).Visible = False
-                    .Columns(14).Visible = False
-                    .Columns(11).Visible = False
-                    .Columns(12).Visible = False
-                    .Columns(15).Visible = False
+                    .Columns(enmCol.Jit_Sur).Visible = False
+                    .Columns(enmCol.Jit_Jur).Visible = False
+                    .Columns(enmCol.Sai_Sur).Visible = False
+                    .Columns(enmCol.Sai_Jur).Visible = False
+                    .Columns(enmCol.Bikou).Visible = False
                 Else
-                    .Columns(13).Visible = True
-                    .Columns(14).Visible = True
-                    .Columns(11).Visible = True
-                    .Columns(12).Visible = True
-                    .Columns(15).Visible = True
+                    .Columns(enmCol.Jit_Sur).Visible = True
+                    .Columns(enmCol.Jit_Jur).Visible = True
+                    .Columns(enmCol.Sai_Sur).Visible = True
+                    .Columns(enmCol.Sai_Jur).Visible = True
+                    .Columns(enmCol.Bikou).Visible = True
                 End If
                 If m_Joken.LotFl = genmLotFl.Normal Then
-                    .Columns(3).Visible = False
-                    .Columns(4).Visible = False
+                    .Columns(enmCol.LotNo).Visible = False
+                    .Columns(enmCol.LotRenban).Visible = False
                 Else
-                    .Columns(3).Visible = True
-                    .Columns(4).Visible = True
+                    .Columns(enmCol.LotNo).Visible = True
+                    .Columns(enmCol.LotRenban).Visible = True
                 End If
 
                 ' Column 7 is 寸法３.
                 If gunyUSE_SUNPOU_3 = 0 Then
-                    .Columns(7).Visible = False
+                    .Columns(enmCol.Sunpou_3).Visible = False
                 End If
             End With
 
