@@ -80,7 +80,7 @@ Public Class FRM_LZ31_001
         ''' </summary>
         HinCd = 0
         HinNm1 = 1
-        HInNm2 = 2
+        HinNm2 = 2
         LotNo = 3
         LotRenban = 4
         Sunpou_1 = 5
@@ -719,7 +719,7 @@ Public Class FRM_LZ31_001
 
                             .Cells(intR, enmCol.HinCd).Text = dtTbl.Rows(intRowIdx)("HIN_CD").ToString
                             .Cells(intR, enmCol.HinNm1).Text = dtTbl.Rows(intRowIdx)("HIN_NM").ToString
-                            .Cells(intR, enmCol.HInNm2).Text = dtTbl.Rows(intRowIdx)("HIN_NM2").ToString
+                            .Cells(intR, enmCol.HinNm2).Text = dtTbl.Rows(intRowIdx)("HIN_NM2").ToString
 
                             .Cells(intR, enmCol.Sunpou_1).Value = dtTbl.Rows(intRowIdx)("SUNPOU_1")
                             .Cells(intR, enmCol.Sunpou_2).Value = dtTbl.Rows(intRowIdx)("SUNPOU_2")
