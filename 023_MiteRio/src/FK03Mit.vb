@@ -339,7 +339,7 @@ Public Module FK03Mit
         Dim strSql As String
         Dim ds As DataSet = Nothing
 
-        Dim strBui4 As gtypFK03Mit = Nothing
+        Dim udtFK03Mit As gtypFK03Mit = Nothing
         Dim dtMain As DataTable
         Dim intWTuki As Integer
 
@@ -374,10 +374,10 @@ Public Module FK03Mit
 
             With dtMain
                 For intWTuki = 0 To .Rows.Count - 1
-                    ' strBui4 is a structure, so Add stores a copy. SetToStruct re-initializes it
+                    ' udtFK03Mit is a structure, so Add stores a copy. SetToStruct re-initializes it
                     ' for each row, so no field carries over from the previous row.
-                    SetToStruct(dtMain.Rows(intWTuki), strBui4)
-                    PO_DataList.Add(strBui4)
+                    SetToStruct(dtMain.Rows(intWTuki), udtFK03Mit)
+                    PO_DataList.Add(udtFK03Mit)
                 Next
             End With
 
