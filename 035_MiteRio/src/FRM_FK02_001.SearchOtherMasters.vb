@@ -598,21 +598,21 @@ Partial Public Class FRM_FK02_001
                 ' Clone copies only the schema, so dt_temp starts with no rows.
                 dt_temp = m_ds.Tables(0).Clone
 
-                Dim dt_temp2() As DataRow
+                Dim drSelected() As DataRow
                 Select Case m_SortHin
                     Case enmHinSort.Km
-                        dt_temp2 = m_ds.Tables(0).Select(w_sql, "HIN_KM ASC")
+                        drSelected = m_ds.Tables(0).Select(w_sql, "HIN_KM ASC")
                     Case enmHinSort.BnrSunpou
                         Dim w_bnr As Integer = cboSortBnrSunpou.SelectedIndex + 1
                         If w_bnr < 1 Or w_bnr > 6 Then w_bnr = 1
-                        dt_temp2 = m_ds.Tables(0).Select(w_sql, "HIN_BNR_CD" & w_bnr & ", SUNPOU_1, SUNPOU_2, SUNPOU_3, SUNPOU_4 ASC")
+                        drSelected = m_ds.Tables(0).Select(w_sql, "HIN_BNR_CD" & w_bnr & ", SUNPOU_1, SUNPOU_2, SUNPOU_3, SUNPOU_4 ASC")
                     Case Else
-                        dt_temp2 = m_ds.Tables(0).Select(w_sql, "HIN_CD ASC")
+                        drSelected = m_ds.Tables(0).Select(w_sql, "HIN_CD ASC")
                 End Select
 
                 'それをdt_tempに入れる
-                For i As Integer = 0 To dt_temp2.Length - 1
-                    dt_temp.ImportRow(dt_temp2(i))
+                For i As Integer = 0 To drSelected.Length - 1
+                    dt_temp.ImportRow(drSelected(i))
                 Next
 
                 'mdsの中を入れ替える
