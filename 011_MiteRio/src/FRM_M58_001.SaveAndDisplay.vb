@@ -373,7 +373,7 @@ Partial Public Class FRM_M58_001
 
             ' Captured on the UI thread before the worker starts. Both the load and the later save
             ' use this value, not whatever is in the box at save time.
-            m_Kousyu_cd = CStr(txtKousuCd.Text)
+            m_Kousyu_cd = txtKousuCd.Text
 
             ' Once the worker is started, its completed handler restores the form, so Finally must
             ' not do it here.
