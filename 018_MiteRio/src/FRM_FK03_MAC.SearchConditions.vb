@@ -168,7 +168,7 @@ Partial Public Class FRM_FK03_MAC
                     ' Left-padding to nine characters lines the numbers up for a text comparison.
                     ' For example, "45" becomes "       45" and sorts before "      123". Text
                     ' longer than nine characters is not padded.
-                    If CStr(.txtJyuNo_Fr.Text).PadLeft(9) > CStr(.txtJyuNo_To.Text).PadLeft(9) Then
+                    If .txtJyuNo_Fr.Text.PadLeft(9) > .txtJyuNo_To.Text.PadLeft(9) Then
                         PO_ErrMsg = "受注Noの範囲指定が不正です。"
                         PO_FocusCtl = .txtJyuNo_To
                         Exit Function
