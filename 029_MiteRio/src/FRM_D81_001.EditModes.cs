@@ -286,7 +286,7 @@ namespace MiteRio
             int lngRtn;
             string PO_WarningMessage = "";
             System.Windows.Forms.Control PO_TargetCtl = null;
-            string strTergetNo = "";
+            string strTargetNo = "";
             bool initializeFlag = false;
             sbyte pALLZERO = 0;
             try
@@ -307,13 +307,13 @@ namespace MiteRio
                 // Otherwise the number just drawn is preset.
                 if (m_Saiban.SAIBANHOU != FKDef.genmSaibanHou.Nyuryoku)
                 {
-                    strTergetNo = Conversions.ToString(m_Saiban.DEN_NO);
+                    strTargetNo = Conversions.ToString(m_Saiban.DEN_NO);
                 }
 
                 //■■========================================================================
                 //■■ 旧データを画面に表示。
                 //■■========================================================================
-                txtDenNo.Text = strTergetNo;
+                txtDenNo.Text = strTargetNo;
                 this.txtDenNo.Modified = false;
 
                 // The new supplier comes from the copy settings, which may be the same as the old
