@@ -998,7 +998,7 @@ namespace MiteRio
                 }
                 else
                 {
-                    string strMassege = "";
+                    string strMessage = "";
 
                     // On failure, the screen is put into InitErr before anything is shown, and
                     // focus goes to F12.
@@ -1007,19 +1007,19 @@ namespace MiteRio
                     //■■========================================================================
                     //■■ 画面を開けなかった表示をする。
                     //■■========================================================================
-                    strMassege = "入金同時支払相殺入力を開始できませんでした。" +
+                    strMessage = "入金同時支払相殺入力を開始できませんでした。" +
                                             "\r\n" + "（仕入先コード＝ " + PI_SirskCd + "）";
                     // The menu guidance is added only when the failure was not code 15.
                     if (showFormFlag)
                     {
-                        strMassege = strMassege + "\r\n\r\nこの仕入先に対する支払入力を行うには、" +
+                        strMessage = strMessage + "\r\n\r\nこの仕入先に対する支払入力を行うには、" +
                                              "\r\n" + "入金入力画面の終了後に、メニューから支払入力を開き、" +
                                              "\r\n" + "支払入力の新規登録で、仕入先コードを入力して下さい。";
                     }
                     // Any detail text is added after a separator.
                     if (PO_WarningMessage != "")
                     {
-                        strMassege = strMassege +
+                        strMessage = strMessage +
                                              "\r\n" + "\r\n" +
                                              "\r\n" + "【 -------- エラーの詳細 -------- 】" +
                                              "\r\n" + "\r\n" + PO_WarningMessage;
@@ -1044,7 +1044,7 @@ namespace MiteRio
                     {
                         Show();
                     }
-                    System.Windows.Forms.MessageBox.Show(strMassege, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+                    System.Windows.Forms.MessageBox.Show(strMessage, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
                 }
             }
         }
