@@ -665,9 +665,9 @@ Module MDL_F03_001
                 ' anything else uses 重量 × 単価, rounded to a whole number. For example, 3 × 1250.5 =
                 ' 3751.5, which is then rounded by the product's rounding rule.
                 If datImp.G_TANKA_KBN = "P" Then
-                    output_tar = COM07_RoundDecimal(datImp.INSU * datImp.TANKA, CInt(0), CType(HinKngHsu_Fl, Com07_RoundKbn), False)
+                    output_tar = COM07_RoundDecimal(datImp.INSU * datImp.TANKA, 0, CType(HinKngHsu_Fl, Com07_RoundKbn), False)
                 Else
-                    output_tar = COM07_RoundDecimal(datImp.JUR * datImp.TANKA, CInt(0), CType(HinKngHsu_Fl, Com07_RoundKbn), False)
+                    output_tar = COM07_RoundDecimal(datImp.JUR * datImp.TANKA, 0, CType(HinKngHsu_Fl, Com07_RoundKbn), False)
                 End If
 
                 '金額チェック
@@ -1243,7 +1243,7 @@ Module MDL_F03_001
             ' KIN is recomputed here from SUR × TANKA with the product's rounding. This value, not
             ' the AutoCalc_Kin result, is what gets stored. AutoCalc_Kin serves only as the range
             ' check above.
-            PO_BdStruct.KIN = COM07_RoundDecimal(PO_BdStruct.SUR * PO_BdStruct.TANKA, CInt(0), CType(m_HinLst(PI_ImpRow.Item("HinLstIdx")).HinMst.KNG_HSU_FL, Com07_RoundKbn), False)
+            PO_BdStruct.KIN = COM07_RoundDecimal(PO_BdStruct.SUR * PO_BdStruct.TANKA, 0, CType(m_HinLst(PI_ImpRow.Item("HinLstIdx")).HinMst.KNG_HSU_FL, Com07_RoundKbn), False)
 
             '金額チェック
             If PO_BdStruct.KIN < -999999999D OrElse PO_BdStruct.KIN > 9999999999D Then
@@ -1560,9 +1560,9 @@ Module MDL_F03_001
             ' "K" prices by weight and any other value by piece count, which is the same rule used
             ' for SUR in SetBdStruct.
             If PI_TankaKbn = "K" Then
-                decKin = COM07_RoundDecimal(PI_Jur * PI_Tanka, CInt(0), CType(PI_KngHsuFl, Com07_RoundKbn), True)
+                decKin = COM07_RoundDecimal(PI_Jur * PI_Tanka, 0, CType(PI_KngHsuFl, Com07_RoundKbn), True)
             Else
-                decKin = COM07_RoundDecimal(PI_Insu * PI_Tanka, CInt(0), CType(PI_KngHsuFl, Com07_RoundKbn), True)
+                decKin = COM07_RoundDecimal(PI_Insu * PI_Tanka, 0, CType(PI_KngHsuFl, Com07_RoundKbn), True)
             End If
 
             ''金額チェック
