@@ -232,9 +232,9 @@ Partial Public Class FRM_LZ21_001
         If chkPreview.Checked = True Then
             ' Load treats only "0" as off, so these two literals must stay paired with the check
             ' in New.
-            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", CStr("1"))
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", "1")
         Else
-            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", CStr("0"))
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", "0")
         End If
 
         'ソート要素の保存
