@@ -106,7 +106,7 @@ Partial Public Class FRM_M58_001
         '値を設定します
         Select Case strName
 
-            Case CStr("txtHinBnrCD")
+            Case "txtHinBnrCD"
                 lblSetumei.Text = "【" & FK01.gstrHIN_BNR1 & "】割増値を設定する" & FK01.gstrHIN_BNR1 & "を指定してください。"
 
             Case Else
@@ -132,21 +132,21 @@ Partial Public Class FRM_M58_001
         Select Case strName
 
             '処理説明
-            Case CStr("btnF5")
+            Case "btnF5"
                 lblSetumei.Text = "【登録】入力内容を保存します"
-            Case CStr("btnF6")
+            Case "btnF6"
                 lblSetumei.Text = "【取消】入力内容を破棄して" & FK01.gstrHIN_BNR1 & "指定に戻ります"
-            Case CStr("btnF7")
+            Case "btnF7"
                 lblSetumei.Text = ""
-            Case CStr("btnF8")
+            Case "btnF8"
                 lblSetumei.Text = ""
-            Case CStr("btnF9")
+            Case "btnF9"
                 lblSetumei.Text = ""
-            Case CStr("btnF10")
+            Case "btnF10"
                 lblSetumei.Text = "【出力】エクセル出力、テキスト出力をします"
-            Case CStr("btnF11")
+            Case "btnF11"
                 lblSetumei.Text = ""
-            Case CStr("btnF12")
+            Case "btnF12"
                 lblSetumei.Text = "【終了】入力/変更内容を破棄してこの画面を終了します"
 
             Case Else
@@ -161,10 +161,10 @@ Partial Public Class FRM_M58_001
         ' Editors other than txtItiranNum_1 and txtItiranNum_2 are routed to the length grid.
         Select Case DirectCast(sender, System.Windows.Forms.Control).Name
 
-            Case CStr("txtItiranNum_1")
+            Case "txtItiranNum_1"
                 FncItiranKeyDown(sender, e, spdMeisai_S1)
 
-            Case CStr("txtItiranNum_2")
+            Case "txtItiranNum_2"
                 FncItiranKeyDown(sender, e, spdMeisai_S2)
 
             Case Else
