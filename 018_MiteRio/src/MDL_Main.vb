@@ -58,7 +58,7 @@ Module MDL_Main
             FK01.gstrPgID = ProgramId
 
             '---- AppConfig利用時は必ず呼んでください。
-            If FK01.FK01_Initialize(True, stMessage) <> CInt(0) Then
+            If FK01.FK01_Initialize(True, stMessage) <> 0 Then
                 '---- 終了処理(不要)
                 Exit Try
             End If
