@@ -6,7 +6,7 @@ Imports FarPoint.Win.Spread
 Partial Public Class CutHistoryForm
     Inherits FRM_COM01_001
 
-    Private m_SpdRowBakcColor As Color = Color.White
+    Private m_SpdRowBackColor As Color = Color.White
     Private m_bAutoDenpyoBox As Boolean = False
     Private m_nDataNo As Integer = 0
 

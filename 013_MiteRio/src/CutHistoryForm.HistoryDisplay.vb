@@ -426,7 +426,7 @@ Err_Section:
                 intSpdRowCnt = intSpdActiveRows
                 Do While intSpdRowCnt < intNewActiveRows
                     SpdComm2.AddNewRow(m_SpdInfo, Me.spd1_Main, intSpdRowCnt, SpdComm2.cellBorderType.Meisai_Top, Nothing)
-                    Me.spd1_Main.Cells(intSpdRowCnt, 0, intSpdRowCnt, m_SpdInfo.ColCnt_Dsp - 1).BackColor = m_SpdRowBakcColor
+                    Me.spd1_Main.Cells(intSpdRowCnt, 0, intSpdRowCnt, m_SpdInfo.ColCnt_Dsp - 1).BackColor = m_SpdRowBackColor
                     ' Re-read from RowCount instead of adding one, so the loop fits however many
                     ' rows each AddNewRow call appends. It ends only once the sheet reaches the
                     ' target, so each call must grow the sheet.
