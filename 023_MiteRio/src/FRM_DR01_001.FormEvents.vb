@@ -13,7 +13,7 @@ Partial Public Class FRM_DR01_001
     Inherits FRM_COM01_001
 
     Private m_SpdRowBakcColor_Upper As Color = FK01.gcolorLightBlue
-    Private m_SpdRowBakcColor_Lower As Color = Color.White
+    Private m_SpdRowBackColor_Lower As Color = Color.White
 
     '========================================================================================
     '● 伝票入力画面（発注）からの呼び出しを想定

@@ -287,8 +287,8 @@ Partial Public Class ReceiptEntryForm
                         ' Colours three rows from the new block's first row: the first with the
                         ' upper colour, the next two with the lower one.
                         .Cells(nRowCount, 0, nRowCount, m_SpdInfo.ColCnt_Dsp - 1).BackColor = m_SpdRowBakcColor_Upper
-                        .Cells(nRowCount + 1, 0, nRowCount + 1, m_SpdInfo.ColCnt_Dsp - 1).BackColor = m_SpdRowBakcColor_Lower
-                        .Cells(nRowCount + 2, 0, nRowCount + 2, m_SpdInfo.ColCnt_Dsp - 1).BackColor = m_SpdRowBakcColor_Lower
+                        .Cells(nRowCount + 1, 0, nRowCount + 1, m_SpdInfo.ColCnt_Dsp - 1).BackColor = m_SpdRowBackColor_Lower
+                        .Cells(nRowCount + 2, 0, nRowCount + 2, m_SpdInfo.ColCnt_Dsp - 1).BackColor = m_SpdRowBackColor_Lower
                     End With
                     nRowCount = spd1_Main.RowCount
                 Loop
