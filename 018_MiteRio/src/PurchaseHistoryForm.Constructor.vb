@@ -12,7 +12,7 @@ Partial Public Class PurchaseHistoryForm
 
 #Region "メンバー変数"
 
-    Private m_SpdRowBakcColor_Upper As System.Drawing.Color = gcolorLightBlue
+    Private m_SpdRowBackColor_Upper As System.Drawing.Color = gcolorLightBlue
     Private m_SpdRowBackColor_Lower As System.Drawing.Color = System.Drawing.Color.White
 
     Private m_bAutoDenpyoBox As Boolean = False

@@ -539,7 +539,7 @@ Partial Public Class PurchaseHistoryForm
                         With spd1_Main
                             ' Colour the first row of the new block as the upper row and the row
                             ' after it as the lower row, so a two-row entry reads as one band.
-                            .Cells(irw, 0, irw, m_SpdInfo.ColCnt_Dsp - 1).BackColor = m_SpdRowBakcColor_Upper
+                            .Cells(irw, 0, irw, m_SpdInfo.ColCnt_Dsp - 1).BackColor = m_SpdRowBackColor_Upper
                             .Cells(irw + 1, 0, irw + 1, m_SpdInfo.ColCnt_Dsp - 1).BackColor = m_SpdRowBackColor_Lower
                         End With
                         ' irw is re-read from RowCount rather than stepped by one, so each pass

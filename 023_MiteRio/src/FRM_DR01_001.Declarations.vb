@@ -422,8 +422,8 @@ Partial Public Class FRM_DR01_001
                     SpdComm2.AddNewRow(m_SpdInfo, spd1_Main, I, SpdComm2.cellBorderType.Meisai_Top, Nothing)
 
                     With spd1_Main
-                        ' 1行目はm_SpdRowBakcColor_Upper、2，3行目はm_SpdRowBackColor_Lowerの背景色
-                        .Cells(I, 0, I, m_SpdInfo.ColCnt_Dsp - 1).BackColor = m_SpdRowBakcColor_Upper
+                        ' 1行目はm_SpdRowBackColor_Upper、2，3行目はm_SpdRowBackColor_Lowerの背景色
+                        .Cells(I, 0, I, m_SpdInfo.ColCnt_Dsp - 1).BackColor = m_SpdRowBackColor_Upper
                         .Cells(I + 1, 0, I + 1, m_SpdInfo.ColCnt_Dsp - 1).BackColor = m_SpdRowBackColor_Lower
                         .Cells(I + 2, 0, I + 2, m_SpdInfo.ColCnt_Dsp - 1).BackColor = m_SpdRowBackColor_Lower
                     End With

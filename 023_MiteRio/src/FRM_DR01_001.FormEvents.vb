@@ -12,7 +12,7 @@ Imports FarPoint.Win
 Partial Public Class FRM_DR01_001
     Inherits FRM_COM01_001
 
-    Private m_SpdRowBakcColor_Upper As Color = FK01.gcolorLightBlue
+    Private m_SpdRowBackColor_Upper As Color = FK01.gcolorLightBlue
     Private m_SpdRowBackColor_Lower As Color = Color.White
 
     '========================================================================================

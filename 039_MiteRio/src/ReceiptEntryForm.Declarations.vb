@@ -286,7 +286,7 @@ Partial Public Class ReceiptEntryForm
                     With spd1_Main
                         ' Colours three rows from the new block's first row: the first with the
                         ' upper colour, the next two with the lower one.
-                        .Cells(nRowCount, 0, nRowCount, m_SpdInfo.ColCnt_Dsp - 1).BackColor = m_SpdRowBakcColor_Upper
+                        .Cells(nRowCount, 0, nRowCount, m_SpdInfo.ColCnt_Dsp - 1).BackColor = m_SpdRowBackColor_Upper
                         .Cells(nRowCount + 1, 0, nRowCount + 1, m_SpdInfo.ColCnt_Dsp - 1).BackColor = m_SpdRowBackColor_Lower
                         .Cells(nRowCount + 2, 0, nRowCount + 2, m_SpdInfo.ColCnt_Dsp - 1).BackColor = m_SpdRowBackColor_Lower
                     End With

@@ -13,7 +13,7 @@ Partial Public Class ReceiptEntryForm
 
 #Region "フォーム内プロパティ(変数)定義"
 
-    Private m_SpdRowBakcColor_Upper As Color = FK01.gcolorLightBlue
+    Private m_SpdRowBackColor_Upper As Color = FK01.gcolorLightBlue
     Private m_SpdRowBackColor_Lower As Color = Color.White
 
     Private m_bAutoDenpyoBox As Boolean = False
