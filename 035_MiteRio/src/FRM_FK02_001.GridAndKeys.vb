@@ -161,7 +161,7 @@ PROC_EXIT:
             wsheet.Columns(4, wsheet.ColumnCount - 1).Visible = False
         End If
 
-        ' The default widths below are applied only while m_exixtIni_ColWidth is False, and they
+        ' The default widths below are applied only while m_existIni_ColWidth is False, and they
         ' are saved at once. The next open of the same mode then finds stored widths.
         Call RestoreColWidth(m_iniFK02Mode.ToString)
 
@@ -172,7 +172,7 @@ PROC_EXIT:
         wsheet.Columns(3).Label = "カナ"
         wsheet.Columns(1).Label = "名称１"
         wsheet.Columns(2).Label = "名称２"
-        If m_exixtIni_ColWidth = False Then
+        If m_existIni_ColWidth = False Then
             ' With no stored widths, the defaults total 150 + 150 + 290 + 290 = 880.
             wsheet.Columns(0).Width = 150
             wsheet.Columns(3).Width = 150
@@ -212,7 +212,7 @@ PROC_EXIT:
         wsheet.Columns(3).Label = "カナ"
         wsheet.Columns(1).Label = "名称１"
         wsheet.Columns(2).Label = "名称２"
-        If m_exixtIni_ColWidth = False Then
+        If m_existIni_ColWidth = False Then
             wsheet.Columns(0).Width = 150
             wsheet.Columns(3).Width = 150
             wsheet.Columns(1).Width = 290
@@ -249,7 +249,7 @@ PROC_EXIT:
         wsheet.Columns(3).Label = "カナ"
         wsheet.Columns(1).Label = "名称１"
         wsheet.Columns(2).Label = "名称２"
-        If m_exixtIni_ColWidth = False Then
+        If m_existIni_ColWidth = False Then
             wsheet.Columns(0).Width = 150
             wsheet.Columns(3).Width = 150
             wsheet.Columns(1).Width = 290
@@ -286,7 +286,7 @@ PROC_EXIT:
         wsheet.Columns(3).Label = "カナ"
         wsheet.Columns(1).Label = "名称１"
         wsheet.Columns(2).Label = "名称２"
-        If m_exixtIni_ColWidth = False Then
+        If m_existIni_ColWidth = False Then
             wsheet.Columns(0).Width = 150
             wsheet.Columns(3).Width = 150
             wsheet.Columns(1).Width = 290
@@ -326,7 +326,7 @@ PROC_EXIT:
         ' delivery point.
         wsheet.Columns(3).Label = "得意先ｺｰﾄﾞ"
         wsheet.Columns(4).Label = "得意先略名"
-        If m_exixtIni_ColWidth = False Then
+        If m_existIni_ColWidth = False Then
             wsheet.Columns(0).Width = 150
             wsheet.Columns(1).Width = 290
             wsheet.Columns(2).Width = 290
@@ -367,7 +367,7 @@ PROC_EXIT:
         ' direct-delivery point.
         wsheet.Columns(3).Label = "仕入先ｺｰﾄﾞ"
         wsheet.Columns(4).Label = "仕入先略名"
-        If m_exixtIni_ColWidth = False Then
+        If m_existIni_ColWidth = False Then
             wsheet.Columns(0).Width = 150
             wsheet.Columns(1).Width = 290
             wsheet.Columns(2).Width = 290
@@ -404,7 +404,7 @@ PROC_EXIT:
         '列ヘッダー、列幅
         wsheet.Columns(0).Label = "運送会社ｺｰﾄﾞ"
         wsheet.Columns(1).Label = "名称"
-        If m_exixtIni_ColWidth = False Then
+        If m_existIni_ColWidth = False Then
             wsheet.Columns(0).Width = 150
             wsheet.Columns(1).Width = 290
             Call SaveColWidth(m_iniFK02Mode.ToString)
@@ -435,7 +435,7 @@ PROC_EXIT:
         wsheet.Columns(0).Label = "送付元ｺｰﾄﾞ"
         wsheet.Columns(1).Label = "名称１"
         wsheet.Columns(2).Label = "名称２"
-        If m_exixtIni_ColWidth = False Then
+        If m_existIni_ColWidth = False Then
             wsheet.Columns(0).Width = 150
             wsheet.Columns(1).Width = 290
             wsheet.Columns(2).Width = 290
@@ -472,7 +472,7 @@ PROC_EXIT:
         wsheet.Columns(1).Label = "品名"
         ' The header of column 2 comes from FK01.gstrKIKAKU_TITLE, not from a fixed string.
         wsheet.Columns(2).Label = FK01.gstrKIKAKU_TITLE '82.09以降
-        If m_exixtIni_ColWidth = False Then
+        If m_existIni_ColWidth = False Then
             wsheet.Columns(0).Width = 150
             wsheet.Columns(3).Width = 150
             wsheet.Columns(1).Width = 290
@@ -508,7 +508,7 @@ PROC_EXIT:
         wsheet.Columns(0).Label = "摘要ｺｰﾄﾞ"
         wsheet.Columns(1).Label = "摘要名１"
         wsheet.Columns(2).Label = "摘要名２"
-        If m_exixtIni_ColWidth = False Then
+        If m_existIni_ColWidth = False Then
             wsheet.Columns(0).Width = 150
             wsheet.Columns(1).Width = 290
             wsheet.Columns(2).Width = 290
@@ -547,7 +547,7 @@ PROC_EXIT:
         wsheet.Columns(2).Label = "口座種別"                             '0.39追加
         wsheet.Columns(3).Label = "カナ名義"                             '0.39追加
 
-        If m_exixtIni_ColWidth = False Then
+        If m_existIni_ColWidth = False Then
             ' The code and account-type columns default narrower (80 and 70) than the name columns
             ' (290).
             wsheet.Columns(0).Width = 80

@@ -700,7 +700,7 @@ Partial Public Class FRM_FK02_001
 
 #Region "iniFileの取得"
     Private m_ds As New DataSet    'データセット
-    Dim m_exixtIni_ColWidth As Boolean = False 'iniカラム幅存在フラグ
+    Dim m_existIni_ColWidth As Boolean = False 'iniカラム幅存在フラグ
 
     ''' <summary>
     ''' iniFile最終出力項目幅を復元
@@ -721,10 +721,10 @@ Partial Public Class FRM_FK02_001
                 Select Case Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name & "_" & PI_sectionNm, "ColWidth_" & intColCnt.ToString, IniStr)
                     Case -50
                         '（設定が無ければ見出し幅をセット）
-                        m_exixtIni_ColWidth = False
+                        m_existIni_ColWidth = False
                     Case 0
                         If IsNumeric(IniStr) = True AndAlso CInt(IniStr) >= 5 Then
-                            m_exixtIni_ColWidth = True
+                            m_existIni_ColWidth = True
                             Me.spdMain.ActiveSheet.Columns(intColCnt).Width = CInt(IniStr)
                         End If
                 End Select
