@@ -147,7 +147,7 @@ Partial Public Class CLS_M32_Toksk
 
             If .YayoiHjo <> "" Then strSQL.AppendLine(" TK.YAYOI_HJO = N'" & FncSqlText(.YayoiHjo) & "' AND ")
             If .BugyoTorisk <> "" Then strSQL.AppendLine(" TK.BUGYO_TORISK = '" & FncSqlText(.BugyoTorisk) & "' AND ")
-            If .DaojinHjo <> "" Then strSQL.AppendLine(" TK.DAIJIN_HJO = '" & FncSqlText(.DaojinHjo) & "' AND ")
+            If .DaijinHjo <> "" Then strSQL.AppendLine(" TK.DAIJIN_HJO = '" & FncSqlText(.DaijinHjo) & "' AND ")
             If .TikuCd <> "" Then strSQL.AppendLine(" TK.TIKU_CD = '" & FncSqlText(.TikuCd) & "' AND ")
             If .PostNo <> "" Then strSQL.AppendLine(" TK.POST_NO = N'" & FncSqlText(.PostNo) & "' AND ")
             If .Adr_Like <> "" Then strSQL.AppendLine(" (TK.ADR1 LIKE N'%" & FncSqlText(.Adr_Like) & "%' OR TK.ADR2 LIKE N'%" & FncSqlText(.Adr_Like) & "%') AND ")

@@ -231,7 +231,7 @@ Partial Public Class CLS_M32_Toksk
         Public Rm_Like As String        '条件指定「略名（LIKE）」
         Public YayoiHjo As String       '弥生非掲
         Public BugyoTorisk As String    '部局（取引先）
-        Public DaojinHjo As String      '代人事項
+        Public DaijinHjo As String      '代人事項
         Public TikuCd As String         '地区コード
         Public PostNo As String         '郵便番号
         Public Adr_Like As String       '条件指定「住所１住所２（LIKE）」
@@ -323,7 +323,7 @@ Partial Public Class CLS_M32_Toksk
             Rm_Like = ""        '条件指定「略名（LIKE）」
             YayoiHjo = ""       '弥生非掲
             BugyoTorisk = ""    '部局（取引先）
-            DaojinHjo = ""      '代人事項
+            DaijinHjo = ""      '代人事項
             TikuCd = ""         '地区コード
             PostNo = ""         '郵便番号
             Adr_Like = ""       '条件指定「住所１住所２（LIKE）」
