@@ -531,7 +531,7 @@ Private Sub btnMemo_Click(sender As System.Object, e As System.EventArgs) Handle
 End Sub
 
 
-Private Sub spd1_EnabledChanged(sender As System.Object, e As System.EventArgs) Handles DetailSpread.EnabledChanged
+Private Sub DetailSpread_EnabledChanged(sender As System.Object, e As System.EventArgs) Handles DetailSpread.EnabledChanged
 
 End Sub
 
