@@ -535,7 +535,7 @@ Private Sub DetailSpread_EnabledChanged(sender As System.Object, e As System.Eve
 
 End Sub
 
-Private Sub spd1_GotFocus(sender As System.Object, e As System.EventArgs) Handles DetailSpread.GotFocus
+Private Sub DetailSpread_GotFocus(sender As System.Object, e As System.EventArgs) Handles DetailSpread.GotFocus
     Call Me.ShowSetumei(DirectCast(sender, Control).Name, -1, -1)
 End Sub
 
