@@ -121,7 +121,7 @@ Partial Public Class FRM_DR01_001
         Dim RtnCode As Integer = -255
         Dim ctl As Control = New Control
         Dim ctlPanel As Control = New Control
-        Dim b As Boolean
+        Dim blnShow As Boolean
         ' With no Panel children the header group ends up 37 high.
         Dim intBottom As Integer = 0
 
@@ -136,18 +136,18 @@ Partial Public Class FRM_DR01_001
                 ' The match is on the exact runtime type name, so GroupBoxes and classes derived
                 ' from Panel are neither collapsed nor measured below.
                 If ctl.GetType.Name = "Panel" Then
-                    b = False
+                    blnShow = False
                     For Each ctlChild As Control In ctl.Controls
                         ' Visible reads False for any child whose parent chain is hidden. This
                         ' check only gives the intended result while pnlHd and the form are shown.
                         If ctlChild.Visible Then
-                            b = True
+                            blnShow = True
                             Exit For
                         End If
                     Next
                     ' Height 0 is used rather than Visible = False so the panel keeps its Top.
                     ' Enabled = False keeps Tab from stopping on anything inside it.
-                    If Not b Then
+                    If Not blnShow Then
                         ctl.Enabled = False
                         ctl.Height = 0
                     End If
