@@ -402,7 +402,7 @@ Public Class FRM_DL31_002
   Private Sub DispJoken1(ByVal PI_IsDisp As Boolean)
     ' The collapsed group keeps 20 pixels for its caption, so the blocks below move by the rest.
     ' With the designer height of 90 that is 70 pixels, up or down.
-    Dim ii As Integer = m_Height_Joken1 - 20
+    Dim intChg As Integer = m_Height_Joken1 - 20
     Dim x As Integer
     Dim y As Integer
 
@@ -412,13 +412,13 @@ Public Class FRM_DL31_002
       '表示する
       Me.grpJoken1.Height = m_Height_Joken1
       Me.btnKyouyu.Text = "非表示"
-      Me.Height = Me.Height + ii
+      Me.Height = Me.Height + intChg
       '座標移動
-      x = Me.grpJoken2.Location.X : y = Me.grpJoken2.Location.Y + ii
+      x = Me.grpJoken2.Location.X : y = Me.grpJoken2.Location.Y + intChg
       Me.grpJoken2.Location = New System.Drawing.Point(x, y)
-      x = Me.grpJoken3.Location.X : y = Me.grpJoken3.Location.Y + ii
+      x = Me.grpJoken3.Location.X : y = Me.grpJoken3.Location.Y + intChg
       Me.grpJoken3.Location = New System.Drawing.Point(x, y)
-      x = Me.Panel1.Location.X : y = Me.Panel1.Location.Y + ii
+      x = Me.Panel1.Location.X : y = Me.Panel1.Location.Y + intChg
       Me.Panel1.Location = New System.Drawing.Point(x, y)
 
       m_IsDispJoken1 = True
@@ -426,13 +426,13 @@ Public Class FRM_DL31_002
       '非表示にする
       Me.grpJoken1.Height = 20
       Me.btnKyouyu.Text = "表示"
-      Me.Height = Me.Height - ii
+      Me.Height = Me.Height - intChg
       '座標移動
-      x = Me.grpJoken2.Location.X : y = Me.grpJoken2.Location.Y - ii
+      x = Me.grpJoken2.Location.X : y = Me.grpJoken2.Location.Y - intChg
       Me.grpJoken2.Location = New System.Drawing.Point(x, y)
-      x = Me.grpJoken3.Location.X : y = Me.grpJoken3.Location.Y - ii
+      x = Me.grpJoken3.Location.X : y = Me.grpJoken3.Location.Y - intChg
       Me.grpJoken3.Location = New System.Drawing.Point(x, y)
-      x = Me.Panel1.Location.X : y = Me.Panel1.Location.Y - ii
+      x = Me.Panel1.Location.X : y = Me.Panel1.Location.Y - intChg
       Me.Panel1.Location = New System.Drawing.Point(x, y)
 
       m_IsDispJoken1 = False
