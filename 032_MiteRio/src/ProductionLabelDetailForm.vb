@@ -498,7 +498,7 @@ Public Class ProductionLabelDetailForm
     ''' value would shift twice.
     ''' </summary>
     Private Sub DispJoken1(ByVal PI_IsDisp As Boolean)
-        Dim lngWidthSpa As Integer = m_Height_Joken1 - 20
+        Dim intChg As Integer = m_Height_Joken1 - 20
 
         If PI_IsDisp = True Then
             '表示
@@ -509,11 +509,11 @@ Public Class ProductionLabelDetailForm
             ToggleJoken1Button.Text = "非表示"
 
             'フォームの高さ設定
-            Me.Height = Me.Height + lngWidthSpa
+            Me.Height = Me.Height + intChg
             'グループボックス都度設定の表示
-            grpJoken2.Location = New Point(grpJoken2.Location.X, grpJoken2.Location.Y + lngWidthSpa)
+            grpJoken2.Location = New Point(grpJoken2.Location.X, grpJoken2.Location.Y + intChg)
             'パネルボタンの表示
-            Panel1.Location = New Point(Panel1.Location.X, Panel1.Location.Y + lngWidthSpa)
+            Panel1.Location = New Point(Panel1.Location.X, Panel1.Location.Y + intChg)
 
             ' Set only after the layout moves, so the flag always matches what is on screen.
             m_IsDispJoken1 = True
@@ -525,11 +525,11 @@ Public Class ProductionLabelDetailForm
 
             ToggleJoken1Button.Text = "表示"
 
-            Me.Height = Me.Height - lngWidthSpa
+            Me.Height = Me.Height - intChg
             'グループボックス都度設定を隠す
-            grpJoken2.Location = New Point(grpJoken2.Location.X, grpJoken2.Location.Y - lngWidthSpa)
+            grpJoken2.Location = New Point(grpJoken2.Location.X, grpJoken2.Location.Y - intChg)
             'パネルボタンを隠す
-            Panel1.Location = New Point(Panel1.Location.X, Panel1.Location.Y - lngWidthSpa)
+            Panel1.Location = New Point(Panel1.Location.X, Panel1.Location.Y - intChg)
 
             m_IsDispJoken1 = False
         End If
