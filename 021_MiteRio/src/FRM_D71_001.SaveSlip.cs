@@ -829,7 +829,7 @@ namespace MiteRio
 		private void FRM_D71_001_AfterBgwKousin(ref object sender)
 		{
 			string lAleMsg = "";
-			var f11AfterBgwKousinFall = false;
+			var f11AfterBgwKousinFail = false;
 
 			try
 			{
@@ -853,8 +853,8 @@ namespace MiteRio
 				{
 					// When the clearing step reports failure, the offset step and
 					// SubAfterKousinBtn are both skipped.
-					f11AfterBgwKousinFall = DoujiKesi(ref lAleMsg);
-					if (f11AfterBgwKousinFall)
+					f11AfterBgwKousinFail = DoujiKesi(ref lAleMsg);
+					if (f11AfterBgwKousinFail)
 					{
 						return;
 					}
@@ -863,7 +863,7 @@ namespace MiteRio
 				// 同時支払相殺
 				if (m_nLetDoujiSousai)
 				{
-					f11AfterBgwKousinFall = DoujiSousai(ref lAleMsg);
+					f11AfterBgwKousinFail = DoujiSousai(ref lAleMsg);
 				}
 			}
 			catch (Exception ex)
@@ -888,9 +888,9 @@ namespace MiteRio
 					m_BgKick.ErrMsg = m_BgKick.ErrMsg + lAleMsg;
 				}
 
-				// SubAfterKousinBtn also runs after a save error or an exception, since the fall
+				// SubAfterKousinBtn also runs after a save error or an exception, since the fail
 				// flag stays false in those paths.
-				if (f11AfterBgwKousinFall == false)
+				if (f11AfterBgwKousinFail == false)
 				{
 					SubAfterKousinBtn();
 				}
