@@ -155,7 +155,7 @@ namespace MiteRio
         internal bool m_bAutoDenpyoBox;
         internal bool m_bAutoUnload;
         internal bool m_bLetDoujiKsi;
-        internal bool m_nLetDoujiSousai;
+        internal bool m_bLetDoujiSousai;
         internal bool m_bOpenedByGenkinTorikomi;
         internal int m_nInitDenkuIdx = -1;
         internal int m_nKyokaKbn_NykKsi;

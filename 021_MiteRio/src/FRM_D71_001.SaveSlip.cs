@@ -861,7 +861,7 @@ namespace MiteRio
 				}
 
 				// 同時支払相殺
-				if (m_nLetDoujiSousai)
+				if (m_bLetDoujiSousai)
 				{
 					f11AfterBgwKousinFail = DoujiSousai(ref lAleMsg);
 				}

@@ -409,7 +409,7 @@ namespace MiteRio {
                 // Reset both flags before any check, so a failed attempt never carries over the
                 // previous run's choice.
                 m_bLetDoujiKsi = false;
-                m_nLetDoujiSousai = false;
+                m_bLetDoujiSousai = false;
 
                 // エディターからデータを吸出し
                 CellUpdateFromEditor(btnF5);
@@ -540,7 +540,7 @@ namespace MiteRio {
                 }
 
                 // 同時入金を使用するかどうか
-                m_nLetDoujiSousai = false;
+                m_bLetDoujiSousai = false;
 
                 // Simultaneous offset is never chained from a save that is itself a
                 // simultaneous-offset save. It also requires the feature to be enabled, add
@@ -551,7 +551,7 @@ namespace MiteRio {
                     {
                         if (m_DoujiSousai.Length > 1)
                         {
-                            m_nLetDoujiSousai = true;
+                            m_bLetDoujiSousai = true;
                         }
                     }
                 }
