@@ -313,7 +313,7 @@ Partial Public Class PurchaseHistoryForm
     Private Sub SubModeKeyInp()
 
         Dim sErrMsg As String = ""
-        Dim eSetFcous As Control = Nothing
+        Dim eSetFocus As Control = Nothing
 
         Try
 
@@ -339,7 +339,7 @@ Partial Public Class PurchaseHistoryForm
             '-------------------------------------------------------------------------------
             '   画面モード設定 : キー情報入力中
             '-------------------------------------------------------------------------------
-            eSetFcous = Me.txtDenNo
+            eSetFocus = Me.txtDenNo
             SubChangeMode(MyMode.KeyInp)
 
         Catch ex As Exception
@@ -351,15 +351,15 @@ Partial Public Class PurchaseHistoryForm
                 Me.Show()
                 ' The preferred control gets focus only when it is enabled. Otherwise the first
                 ' tab stop after pnlKey is selected.
-                If eSetFcous IsNot Nothing AndAlso eSetFcous.Enabled Then
-                    eSetFcous.Focus()
+                If eSetFocus IsNot Nothing AndAlso eSetFocus.Enabled Then
+                    eSetFocus.Focus()
                 Else
                     Me.SelectNextControl(Me.pnlKey, True, True, True, True)
                     ' ActiveControl can be Nothing here. The resulting exception is swallowed by
                     ' the surrounding Try.
                     Me.ActiveControl.Focus()
                 End If
-                eSetFcous = Nothing
+                eSetFocus = Nothing
             Catch exFocus As Exception
                 'フォーカスセット処理でエラーが発生した場合は、処理を続行する
             End Try
@@ -377,7 +377,7 @@ Partial Public Class PurchaseHistoryForm
     Private Sub SubModeRirekiDsp()
 
         Dim sErrMsg As String = ""
-        Dim eSetFcous As Control = Nothing
+        Dim eSetFocus As Control = Nothing
 
         Try
             ' The form is disabled while data loads to block input. Finally always re-enables it,
@@ -397,7 +397,7 @@ Partial Public Class PurchaseHistoryForm
             '--------------------------------------------------------------------------------------
             '   入力チェック
             '--------------------------------------------------------------------------------------
-            If ValidateInput(eSetFcous, sErrMsg) <> 0 Then Exit Try
+            If ValidateInput(eSetFocus, sErrMsg) <> 0 Then Exit Try
 
             ' m_nRirekiPos was set by ValidateInput to the last index, and the count shown is
             ' taken after a duplicate newest entry may have been removed.
@@ -418,7 +418,7 @@ Partial Public Class PurchaseHistoryForm
 
             ' Display starts at the newest revision, so moving to the previous one is the first
             ' useful step.
-            eSetFcous = Me.btnMovePrevious
+            eSetFocus = Me.btnMovePrevious
 
         Catch ex As Exception
             Dim objStackTrace As New StackTrace()
@@ -429,15 +429,15 @@ Partial Public Class PurchaseHistoryForm
             ' take focus.
             Me.Enabled = True
             Try
-                If eSetFcous IsNot Nothing AndAlso eSetFcous.Enabled Then
-                    eSetFcous.Focus()
+                If eSetFocus IsNot Nothing AndAlso eSetFocus.Enabled Then
+                    eSetFocus.Focus()
                 Else
                     ' If btnMovePrevious was not set or is disabled, focus goes to the first tab
                     ' stop after HeaderPanel.
                     Me.SelectNextControl(Me.HeaderPanel, True, True, True, True)
                     Me.ActiveControl.Focus()
                 End If
-                eSetFcous = Nothing
+                eSetFocus = Nothing
             Catch exFocus As Exception
                 'フォーカスセット処理でエラーが発生した場合は、処理を続行する
             End Try
@@ -456,7 +456,7 @@ Partial Public Class PurchaseHistoryForm
     Private Sub SubModeQuickDsp(ByVal PI_DataNo As Integer)
 
         Dim sErrMsg As String = ""
-        Dim eSetFcous As Control = Nothing
+        Dim eSetFocus As Control = Nothing
         Dim bOutSuccess As Boolean = False
 
         Try
@@ -597,7 +597,7 @@ Partial Public Class PurchaseHistoryForm
             SubChangeMode(MyMode.QuickDsp)
 
             ' A single record offers no navigation, so focus goes to F12.
-            eSetFcous = Me.btnF12
+            eSetFocus = Me.btnF12
 
             bOutSuccess = True
 
@@ -618,13 +618,13 @@ Partial Public Class PurchaseHistoryForm
             Me.Show()
 
             Try
-                If eSetFcous IsNot Nothing AndAlso eSetFcous.Enabled Then
-                    eSetFcous.Focus()
+                If eSetFocus IsNot Nothing AndAlso eSetFocus.Enabled Then
+                    eSetFocus.Focus()
                 Else
                     Me.SelectNextControl(Me.HeaderPanel, True, True, True, True)
                     Me.ActiveControl.Focus()
                 End If
-                eSetFcous = Nothing
+                eSetFocus = Nothing
             Catch exFocus As Exception
                 'フォーカスセット処理でエラーが発生した場合は、処理を続行する
             End Try
