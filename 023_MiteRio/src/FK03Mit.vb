@@ -37,7 +37,7 @@ Public Module FK03Mit
         Save = 1
         Request = 2
         Back = 4
-        ApproveFirsr = 8
+        ApproveFirst = 8
         ApproveEnd = &H10
         ''' <summary>
         ''' Any = 31 is the sum of all five approval bits (1 + 2 + 4 + 8 + 16). Lock (&amp;H80) is
