@@ -21,7 +21,7 @@ Partial Public Class FRM_LS03_001
         Dim strErrMsg As String = ""
 
         Dim dtTbl As DataTable
-        Dim intHeigthGrpMeisai As Integer = 3
+        Dim intHeightGrpMeisai As Integer = 3
         Dim intHeightGrpKei As Integer = 1
 
         Try
@@ -34,7 +34,7 @@ Partial Public Class FRM_LS03_001
             dtTbl = m_ds.Tables(0)
 
             'initialize key(last,current)
-            If SetPreKey(dtTbl.Rows(0), strErrMsg, intHeigthGrpMeisai, intHeightGrpKei) < 0 Then
+            If SetPreKey(dtTbl.Rows(0), strErrMsg, intHeightGrpMeisai, intHeightGrpKei) < 0 Then
                 Exit Try
             End If
 
@@ -99,21 +99,21 @@ Partial Public Class FRM_LS03_001
                         If (m_preKey(1) = m_curKey(1) And m_curJoken.ColNm_Key(2) <> "" And m_preKey(2) = m_curKey(2) And m_curJoken.ColNm_Key(3) <> "" And m_preKey(3) = m_curKey(3)) = False Then
                             'calc last grouping(group level).
                             If m_preKey(1) = m_curKey(1) And m_curJoken.ColNm_Key(2) <> "" And m_preKey(2) = m_curKey(2) Then
-                                intHeigthGrpMeisai = 3
+                                intHeightGrpMeisai = 3
                                 intHeightGrpKei = 3
                             Else
                                 If m_preKey(1) = m_curKey(1) Then
-                                    intHeigthGrpMeisai = 3
+                                    intHeightGrpMeisai = 3
                                     intHeightGrpKei = 2
                                 Else
-                                    intHeigthGrpMeisai = 3
+                                    intHeightGrpMeisai = 3
                                     intHeightGrpKei = 1
                                 End If
                             End If
                             ' Totals are written innermost first. Each level is cleared right
                             ' after it prints, so it starts the new group at zero. Level 0 is
                             ' never cleared here, so it keeps the grand total.
-                            For ii As Integer = intHeigthGrpMeisai To intHeightGrpKei Step -1
+                            For ii As Integer = intHeightGrpMeisai To intHeightGrpKei Step -1
                                 ' Subtotals are written before SetPreKey runs for this row, so
                                 ' their labels use the m_keyNm values set for the previous row.
                                 If PrintRowHyo_Kei(ii, strErrMsg) < 0 Then
@@ -132,7 +132,7 @@ Partial Public Class FRM_LS03_001
                         Else
                             blnExceedLineOnly = False
                         End If
-                        If SetPreKey(dtTbl.Rows(iRow), strErrMsg, intHeigthGrpMeisai, intHeightGrpKei) < 0 Then
+                        If SetPreKey(dtTbl.Rows(iRow), strErrMsg, intHeightGrpMeisai, intHeightGrpKei) < 0 Then
                             Exit Try
                         End If
                         ' PrintRowHyo_Meisai shows its own message box on failure, so strErrMsg
