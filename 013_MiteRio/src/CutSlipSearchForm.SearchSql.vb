@@ -421,7 +421,7 @@ Partial Public Class CutSlipSearchForm
     ''' </summary>
     Private Sub SelectData()
 
-        Dim strErrMassage As String = ""
+        Dim strErrMessage As String = ""
 
         Dim structData As New CutLookup.CutRecord
 
@@ -478,13 +478,13 @@ Partial Public Class CutSlipSearchForm
         Catch ex As Exception
 
             Dim sf As StackFrame = New StackTrace().GetFrame(0)         'StackFrameオブジェクトの作成
-            strErrMassage = ex.Message & vbCrLf & vbCrLf & sf.GetMethod.ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
+            strErrMessage = ex.Message & vbCrLf & vbCrLf & sf.GetMethod.ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
 
         Finally
-            ' strErrMassage is set only in the Catch block, so the message box appears only after
+            ' strErrMessage is set only in the Catch block, so the message box appears only after
             ' a failure.
-            If strErrMassage <> "" Then
-                MessageBox.Show(strErrMassage, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            If strErrMessage <> "" Then
+                MessageBox.Show(strErrMessage, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
 
