@@ -131,7 +131,7 @@ Public Class FRM_M02_002
     ''' 0 is the success result of the FK01 calls.
     ''' </summary>
     Private ReadOnly CINT_RET_EXIST As Integer = 0
-    Private ReadOnly CINT_RET_NOTHNG As Integer = 15
+    Private ReadOnly CINT_RET_NOTHING As Integer = 15
     Private ReadOnly CINT_RET_REFER_CANCEL As Integer = 100
     Private ReadOnly CINT_RET_ERR_NUMBER As Integer = -255
     '決算年月日変更画面のProcedureID
@@ -1154,7 +1154,7 @@ Public Class FRM_M02_002
                 If funcResult = CINT_RET_EXIST Then
                     Exit Do 'アクティブ画面有りの場合メッセージ無
 
-                ElseIf funcResult = CINT_RET_NOTHNG Then
+                ElseIf funcResult = CINT_RET_NOTHING Then
                     ' A result of 15 means the target screen is open. Its window is brought to the
                     ' front before the user is asked to close it.
                     Dim intRet As Integer _
