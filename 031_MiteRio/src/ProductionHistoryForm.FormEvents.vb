@@ -69,7 +69,7 @@ Private Sub ProductionHistoryForm_Load(sender As System.Object, e As System.Even
 
     Dim strValue As String = ""
 
-    Dim ScreanInitializeFlg As Boolean = False
+    Dim ScreenInitializeFlg As Boolean = False
 
     Try
 
@@ -157,7 +157,7 @@ Private Sub ProductionHistoryForm_Load(sender As System.Object, e As System.Even
 
         ' This is set only after every step succeeds, so any Exit Try or exception leaves it
         ' False.
-        ScreanInitializeFlg = True
+        ScreenInitializeFlg = True
 
     Catch ex As Exception
 
@@ -167,7 +167,7 @@ Private Sub ProductionHistoryForm_Load(sender As System.Object, e As System.Even
     Finally
 
         ' A failed load puts the screen into the InitErr mode.
-        If ScreanInitializeFlg = False Then
+        If ScreenInitializeFlg = False Then
             SubChangeMode(MyMode.InitErr)
         End If
 
