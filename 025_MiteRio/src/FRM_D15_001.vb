@@ -415,7 +415,7 @@ Public Partial Class FRM_D15_001
         Dim udtSijiJoken As New MDL_D15_001.gtypSijiJoken
 
         Dim numTargetCnt As Integer = 0
-        Dim numHenkoTagetCnt As Integer = 0
+        Dim numHenkoTargetCnt As Integer = 0
 
         Try
             ' Disabling the form raises EnabledChanged, which shows the wait cursor and progress
@@ -445,7 +445,7 @@ Public Partial Class FRM_D15_001
 
             '■MDL
             intRet = MDL_D15_001.RecalcSoukoMovingAvg _
-                                (Me, udtSijiJoken, strLogFile, numTargetCnt, numHenkoTagetCnt, strErrMsg)
+                                (Me, udtSijiJoken, strLogFile, numTargetCnt, numHenkoTargetCnt, strErrMsg)
             Select Case intRet
                 ' These two codes mean the recalculation failed partway. The message from the
                 ' module gets a prompt to run again, and Finally shows it.
@@ -465,7 +465,7 @@ Public Partial Class FRM_D15_001
             End Select
 
             '■ 画面上の完了オブジェクトの表示
-            MessageBox.Show("" & numTargetCnt & "件の売上明細の原単価と原価を再計算値で更新しました。（売上伝票は" & numHenkoTagetCnt & "件）" _
+            MessageBox.Show("" & numTargetCnt & "件の売上明細の原単価と原価を再計算値で更新しました。（売上伝票は" & numHenkoTargetCnt & "件）" _
                             , C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Information)
 
         Catch ex As Exception
