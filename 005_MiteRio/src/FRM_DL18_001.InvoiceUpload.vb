@@ -192,7 +192,7 @@ Partial Public Class FRM_DL18_001
                             GoTo RoopNext
                         End If
 
-                        Dim WW_TergetCnt As Integer = 0
+                        Dim WW_TargetCnt As Integer = 0
                         ' Uses the same data number, "S" + SimeYmd, as DataNo on the upload data
                         ' below.
                         WkRtn = ChoboRecordCheck("tk", WR_USER_NAME,
@@ -201,7 +201,7 @@ Partial Public Class FRM_DL18_001
                                                      MDL_FK30_WebReport.m_PgTableInfo.PG_NM,
                                                      gstrInpMan,
                                                      PO_ErrMsg,
-                                                     WW_TergetCnt)
+                                                     WW_TargetCnt)
                         If WkRtn <> FK_COMPLETE Then
                             WW_TergetCurrentTransaction = 1
                             GoTo RoopNext
