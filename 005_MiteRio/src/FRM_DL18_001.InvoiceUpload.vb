@@ -38,7 +38,7 @@ Partial Public Class FRM_DL18_001
         Dim WW_TORIKSCD As String = ""
         Dim WR_USER_NAME As String = ""
         Dim w_filename As String = ""
-        Dim WW_TergetCurrentTransaction As Integer = 0
+        Dim WW_TargetCurrentTransaction As Integer = 0
         Dim WW_DenNos As String = ""
         Dim WW_BodyThere As Integer = 0
         Dim WW_AllGokeiKin As Decimal = 0
@@ -158,13 +158,13 @@ Partial Public Class FRM_DL18_001
                         If gcnnWReport.BeginTrans <> 0 Then
                             MessageBox.Show("トランザクションの開始に失敗しました。登録スキップして処理を継続します。", _
                             C_XLS_SHEET_NM_SEI, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                            WW_TergetCurrentTransaction = 1
+                            WW_TargetCurrentTransaction = 1
                             GoTo RoopNext
                         End If
                         ' Set only after BeginTrans succeeds, so a failed BeginTrans reaches
                         ' RoopNext without a rollback.
                         wTork = True
-                        WW_TergetCurrentTransaction = 0
+                        WW_TargetCurrentTransaction = 0
 
                         ' 取引先情報設定
                         m_WRUploadTorihikiskCd = ""
@@ -177,7 +177,7 @@ Partial Public Class FRM_DL18_001
                                 MessageBox.Show(PO_ErrMsg, C_XLS_SHEET_NM_SEI,
                                             MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                             End If
-                            WW_TergetCurrentTransaction = 1
+                            WW_TargetCurrentTransaction = 1
                             GoTo RoopNext
                         End If
                         ' Here only FK_COMPLETE is accepted, unlike the checks on WR_USER_NAME
@@ -188,7 +188,7 @@ Partial Public Class FRM_DL18_001
                                 MessageBox.Show(PO_ErrMsg, C_XLS_SHEET_NM_SEI,
                                             MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                             End If
-                            WW_TergetCurrentTransaction = 1
+                            WW_TargetCurrentTransaction = 1
                             GoTo RoopNext
                         End If
 
@@ -203,7 +203,7 @@ Partial Public Class FRM_DL18_001
                                                      PO_ErrMsg,
                                                      WW_TargetCnt)
                         If WkRtn <> FK_COMPLETE Then
-                            WW_TergetCurrentTransaction = 1
+                            WW_TargetCurrentTransaction = 1
                             GoTo RoopNext
                         End If
 
@@ -253,7 +253,7 @@ Partial Public Class FRM_DL18_001
                         ' １枚出力
                         WkRtn = Print_OneSeqsk()
                         If WkRtn < 0 Then
-                            WW_TergetCurrentTransaction = 1
+                            WW_TargetCurrentTransaction = 1
                             GoTo RoopNext
                         End If
 
@@ -350,7 +350,7 @@ Roopend:
                         ' A failed upload rolls back this customer's transaction at RoopNext.
                         WkRtn = WRUploadProcess(wData, 0, WR_USER_NAME, PO_ErrMsg, 0)
                         If WkRtn <> FK_COMPLETE Then
-                            WW_TergetCurrentTransaction = 1
+                            WW_TargetCurrentTransaction = 1
                             GoTo RoopNext
                         End If
 
@@ -371,10 +371,10 @@ Roopend:
                     End If
 RoopNext:
                     'エラー時はWebReport DBロールバック
-                    If wTork And WW_TergetCurrentTransaction = 1 Then
+                    If wTork And WW_TargetCurrentTransaction = 1 Then
                         gcnnWReport.RollBack()
                         wTork = False
-                        WW_TergetCurrentTransaction = 0
+                        WW_TargetCurrentTransaction = 0
                         m_WRUploadTorihikiskCd = ""
                         m_WRUploadTorihikiskNm1 = ""
                         m_WRUploadTorihikiskNm2 = ""
