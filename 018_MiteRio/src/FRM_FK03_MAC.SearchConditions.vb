@@ -19,7 +19,7 @@ Partial Public Class FRM_FK03_MAC
 
         Dim Ctl As New Control
         Dim CtlP As New Control
-        Dim IsAnyCtlVisble As Boolean
+        Dim IsAnyCtlVisible As Boolean
         Dim nGrpJoken2Height_Shrink As Integer = 0      'パネル縮小後の高さを保持する変数
 
         Try
@@ -36,16 +36,16 @@ Partial Public Class FRM_FK03_MAC
                     '見つかったパネル配下に可視状態にあるコントロールがなければ、
                     'そのパネル自体を無効にし、高さを0にする
                     '---------------------------------------------------------------------------------------
-                    IsAnyCtlVisble = False
+                    IsAnyCtlVisible = False
                     For Each CtlP In Ctl.Controls
                         If CtlP.Visible = True Then
-                            IsAnyCtlVisble = True
+                            IsAnyCtlVisible = True
                             Exit For
                         End If
                     Next
                     ' A sub-panel with no visible child is disabled and given a height of 0, so it
                     ' adds only its Top to the bottom edge computed below.
-                    If IsAnyCtlVisble = False Then
+                    If IsAnyCtlVisible = False Then
                         Ctl.Enabled = False
                         Ctl.Height = 0
                     End If
