@@ -135,9 +135,9 @@ Partial Public Class FRM_DL18_001
                     WkRtn = GetWRUser(drSRow(i).Item("WR_USER_NAME"), PO_ErrMsg)
                     If WkRtn = 15 Then '
                         ' 対象データなし
-                        GoTo RoopNext
+                        GoTo LoopNext
                     ElseIf WkRtn < 0 Then
-                        GoTo RoopNext
+                        GoTo LoopNext
                     Else
                         ' アップロード対象取引先
                     End If
@@ -159,10 +159,10 @@ Partial Public Class FRM_DL18_001
                             MessageBox.Show("トランザクションの開始に失敗しました。登録スキップして処理を継続します。", _
                             C_XLS_SHEET_NM_SEI, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                             WW_TargetCurrentTransaction = 1
-                            GoTo RoopNext
+                            GoTo LoopNext
                         End If
                         ' Set only after BeginTrans succeeds, so a failed BeginTrans reaches
-                        ' RoopNext without a rollback.
+                        ' LoopNext without a rollback.
                         wTork = True
                         WW_TargetCurrentTransaction = 0
 
@@ -178,7 +178,7 @@ Partial Public Class FRM_DL18_001
                                             MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                             End If
                             WW_TargetCurrentTransaction = 1
-                            GoTo RoopNext
+                            GoTo LoopNext
                         End If
                         ' Here only FK_COMPLETE is accepted, unlike the checks on WR_USER_NAME
                         ' above.
@@ -189,7 +189,7 @@ Partial Public Class FRM_DL18_001
                                             MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                             End If
                             WW_TargetCurrentTransaction = 1
-                            GoTo RoopNext
+                            GoTo LoopNext
                         End If
 
                         Dim WW_TargetCnt As Integer = 0
@@ -204,7 +204,7 @@ Partial Public Class FRM_DL18_001
                                                      WW_TargetCnt)
                         If WkRtn <> FK_COMPLETE Then
                             WW_TargetCurrentTransaction = 1
-                            GoTo RoopNext
+                            GoTo LoopNext
                         End If
 
                     Else
@@ -254,7 +254,7 @@ Partial Public Class FRM_DL18_001
                         WkRtn = Print_OneSeqsk()
                         If WkRtn < 0 Then
                             WW_TargetCurrentTransaction = 1
-                            GoTo RoopNext
+                            GoTo LoopNext
                         End If
 
                         '確認済みフラグを設定する
@@ -347,11 +347,11 @@ Roopend:
 
                             .Inpman = gstrInpMan
                         End With
-                        ' A failed upload rolls back this customer's transaction at RoopNext.
+                        ' A failed upload rolls back this customer's transaction at LoopNext.
                         WkRtn = WRUploadProcess(wData, 0, WR_USER_NAME, PO_ErrMsg, 0)
                         If WkRtn <> FK_COMPLETE Then
                             WW_TargetCurrentTransaction = 1
-                            GoTo RoopNext
+                            GoTo LoopNext
                         End If
 
                         'WebReport DBコミット
@@ -369,7 +369,7 @@ Roopend:
                         End If
 
                     End If
-RoopNext:
+LoopNext:
                     'エラー時はWebReport DBロールバック
                     If wTork And WW_TargetCurrentTransaction = 1 Then
                         gcnnWReport.RollBack()
