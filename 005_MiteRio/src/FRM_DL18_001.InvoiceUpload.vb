@@ -244,7 +244,7 @@ Partial Public Class FRM_DL18_001
                                                     + CType(w_drUriageKin(j).Item("IKKATUZEI"), Decimal))
                                 Next
 
-                                GoTo Roopend
+                                GoTo LoopEnd
                             Else
                                 WW_AllGokeiKin = CType(m_drSeqsk.Item("URI_KIN"), Decimal) + CType(m_drSeqsk.Item("IKKATUZEI"), Decimal)
                             End If
@@ -277,7 +277,7 @@ Partial Public Class FRM_DL18_001
                             Exit Try
                         End If
                     End If
-Roopend:
+LoopEnd:
                     'グルーピングキー設定
                     WW_TORIKSCD = CStr(m_drSeqsk.Item("NYUKIN_GRP_KBN")).Trim
                     '次レコードのグルーピングキー（終端処理用）
