@@ -146,10 +146,10 @@ Partial Public Class FRM_DL18_001
             ' Frame 0 of a trace created here is this method, so the message names this class and
             ' method.
             Dim trace As New System.Diagnostics.StackTrace()
-            Dim Flame As System.Diagnostics.StackFrame = trace.GetFrame(0)
+            Dim frame As System.Diagnostics.StackFrame = trace.GetFrame(0)
             msg = ex.Message & vbCrLf & vbCrLf &
-                  Flame.GetMethod.ReflectedType.ToString & vbCrLf &
-                  Flame.GetMethod.Name
+                  frame.GetMethod.ReflectedType.ToString & vbCrLf &
+                  frame.GetMethod.Name
         Finally
             ' When a called step fails, it has already shown its own message and msg stays empty
             ' here, so only one box appears.
@@ -201,10 +201,10 @@ Partial Public Class FRM_DL18_001
             Print_OneDenpyo_Uri = 0
         Catch ex As Exception
             Dim trace As New System.Diagnostics.StackTrace()
-            Dim Flame As System.Diagnostics.StackFrame = trace.GetFrame(0)
+            Dim frame As System.Diagnostics.StackFrame = trace.GetFrame(0)
             msg = ex.Message & vbCrLf & vbCrLf &
-                  Flame.GetMethod.ReflectedType.ToString & vbCrLf &
-                  Flame.GetMethod.Name
+                  frame.GetMethod.ReflectedType.ToString & vbCrLf &
+                  frame.GetMethod.Name
         Finally
             If msg <> "" Then
                 MessageBox.Show(msg, C_XLS_SHEET_NM_SEI, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -241,10 +241,10 @@ Partial Public Class FRM_DL18_001
             Print_OneDenpyo_Nyk = 0
         Catch ex As Exception
             Dim trace As New System.Diagnostics.StackTrace()
-            Dim Flame As System.Diagnostics.StackFrame = trace.GetFrame(0)
+            Dim frame As System.Diagnostics.StackFrame = trace.GetFrame(0)
             msg = ex.Message & vbCrLf & vbCrLf &
-                  Flame.GetMethod.ReflectedType.ToString & vbCrLf &
-                  Flame.GetMethod.Name
+                  frame.GetMethod.ReflectedType.ToString & vbCrLf &
+                  frame.GetMethod.Name
         Finally
             If msg <> "" Then
                 MessageBox.Show(msg, C_XLS_SHEET_NM_SEI, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -492,10 +492,10 @@ Partial Public Class FRM_DL18_001
             Print_MeisaiUriNormal = 0
         Catch ex As Exception
             Dim trace As New System.Diagnostics.StackTrace()
-            Dim Flame As System.Diagnostics.StackFrame = trace.GetFrame(0)
+            Dim frame As System.Diagnostics.StackFrame = trace.GetFrame(0)
             msg = ex.Message & vbCrLf & vbCrLf &
-                  Flame.GetMethod.ReflectedType.ToString & vbCrLf &
-                  Flame.GetMethod.Name
+                  frame.GetMethod.ReflectedType.ToString & vbCrLf &
+                  frame.GetMethod.Name
         Finally
             If msg <> "" Then
                 MessageBox.Show(msg, C_XLS_SHEET_NM_SEI, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
