@@ -309,8 +309,8 @@ Partial Public Class CLS_M32_Toksk
         Catch ex As Exception
             ' Frame 0 of a new StackTrace is this method. The message becomes the exception text,
             ' a blank line, then the class name and method name.
-            Dim _StakTrace As New System.Diagnostics.StackTrace
-            Dim _StakFrame As System.Diagnostics.StackFrame = _StakTrace.GetFrame(0)
+            Dim _StackTrace As New System.Diagnostics.StackTrace
+            Dim _StakFrame As System.Diagnostics.StackFrame = _StackTrace.GetFrame(0)
             PO_ErrMsg = ex.Message & Chr(13) & Chr(10) & Chr(13) & Chr(10) & _StakFrame.GetMethod.ReflectedType.ToString & Chr(13) & Chr(10) & _StakFrame.GetMethod.Name
         End Try
 
@@ -454,8 +454,8 @@ Partial Public Class CLS_M32_Toksk
             iRtn = 0
 
         Catch ex As Exception
-            Dim _StakTrace As New System.Diagnostics.StackTrace
-            Dim _StakFrame As System.Diagnostics.StackFrame = _StakTrace.GetFrame(0)
+            Dim _StackTrace As New System.Diagnostics.StackTrace
+            Dim _StakFrame As System.Diagnostics.StackFrame = _StackTrace.GetFrame(0)
             PO_ErrMsg = ex.Message & Chr(13) & Chr(10) & Chr(13) & Chr(10) & _StakFrame.GetMethod.ReflectedType.ToString & Chr(13) & Chr(10) & _StakFrame.GetMethod.Name
         Finally
             Try : If Not ds Is Nothing Then ds.Dispose()
@@ -725,8 +725,8 @@ Partial Public Class CLS_M32_Toksk
             ' =========================================================================================================================
 
         Catch ex As Exception
-            Dim _StakTrace As New System.Diagnostics.StackTrace
-            Dim _StakFrame As System.Diagnostics.StackFrame = _StakTrace.GetFrame(0)
+            Dim _StackTrace As New System.Diagnostics.StackTrace
+            Dim _StakFrame As System.Diagnostics.StackFrame = _StackTrace.GetFrame(0)
             PO_ErrMsg = ex.Message & Chr(13) & Chr(10) & Chr(13) & Chr(10) & _StakFrame.GetMethod.ReflectedType.ToString & Chr(13) & Chr(10) & _StakFrame.GetMethod.Name
         End Try
 
@@ -794,8 +794,8 @@ Partial Public Class CLS_M32_Toksk
             iRtn = 0
 
         Catch ex As Exception
-            Dim _StakTrace As New System.Diagnostics.StackTrace
-            Dim _StakFrame As System.Diagnostics.StackFrame = _StakTrace.GetFrame(0)
+            Dim _StackTrace As New System.Diagnostics.StackTrace
+            Dim _StakFrame As System.Diagnostics.StackFrame = _StackTrace.GetFrame(0)
             PO_ErrMsg = ex.Message & Chr(13) & Chr(10) & Chr(13) & Chr(10) & _StakFrame.GetMethod.ReflectedType.ToString & Chr(13) & Chr(10) & _StakFrame.GetMethod.Name
         Finally
             Try
