@@ -310,8 +310,8 @@ Partial Public Class CLS_M32_Toksk
             ' Frame 0 of a new StackTrace is this method. The message becomes the exception text,
             ' a blank line, then the class name and method name.
             Dim _StackTrace As New System.Diagnostics.StackTrace
-            Dim _StakFrame As System.Diagnostics.StackFrame = _StackTrace.GetFrame(0)
-            PO_ErrMsg = ex.Message & Chr(13) & Chr(10) & Chr(13) & Chr(10) & _StakFrame.GetMethod.ReflectedType.ToString & Chr(13) & Chr(10) & _StakFrame.GetMethod.Name
+            Dim _StackFrame As System.Diagnostics.StackFrame = _StackTrace.GetFrame(0)
+            PO_ErrMsg = ex.Message & Chr(13) & Chr(10) & Chr(13) & Chr(10) & _StackFrame.GetMethod.ReflectedType.ToString & Chr(13) & Chr(10) & _StackFrame.GetMethod.Name
         End Try
 
         ' The list is returned even after an exception, and it then holds only the errors found so
@@ -455,8 +455,8 @@ Partial Public Class CLS_M32_Toksk
 
         Catch ex As Exception
             Dim _StackTrace As New System.Diagnostics.StackTrace
-            Dim _StakFrame As System.Diagnostics.StackFrame = _StackTrace.GetFrame(0)
-            PO_ErrMsg = ex.Message & Chr(13) & Chr(10) & Chr(13) & Chr(10) & _StakFrame.GetMethod.ReflectedType.ToString & Chr(13) & Chr(10) & _StakFrame.GetMethod.Name
+            Dim _StackFrame As System.Diagnostics.StackFrame = _StackTrace.GetFrame(0)
+            PO_ErrMsg = ex.Message & Chr(13) & Chr(10) & Chr(13) & Chr(10) & _StackFrame.GetMethod.ReflectedType.ToString & Chr(13) & Chr(10) & _StackFrame.GetMethod.Name
         Finally
             Try : If Not ds Is Nothing Then ds.Dispose()
             Catch ex As Exception
@@ -726,8 +726,8 @@ Partial Public Class CLS_M32_Toksk
 
         Catch ex As Exception
             Dim _StackTrace As New System.Diagnostics.StackTrace
-            Dim _StakFrame As System.Diagnostics.StackFrame = _StackTrace.GetFrame(0)
-            PO_ErrMsg = ex.Message & Chr(13) & Chr(10) & Chr(13) & Chr(10) & _StakFrame.GetMethod.ReflectedType.ToString & Chr(13) & Chr(10) & _StakFrame.GetMethod.Name
+            Dim _StackFrame As System.Diagnostics.StackFrame = _StackTrace.GetFrame(0)
+            PO_ErrMsg = ex.Message & Chr(13) & Chr(10) & Chr(13) & Chr(10) & _StackFrame.GetMethod.ReflectedType.ToString & Chr(13) & Chr(10) & _StackFrame.GetMethod.Name
         End Try
 
         Return iRtn
@@ -795,8 +795,8 @@ Partial Public Class CLS_M32_Toksk
 
         Catch ex As Exception
             Dim _StackTrace As New System.Diagnostics.StackTrace
-            Dim _StakFrame As System.Diagnostics.StackFrame = _StackTrace.GetFrame(0)
-            PO_ErrMsg = ex.Message & Chr(13) & Chr(10) & Chr(13) & Chr(10) & _StakFrame.GetMethod.ReflectedType.ToString & Chr(13) & Chr(10) & _StakFrame.GetMethod.Name
+            Dim _StackFrame As System.Diagnostics.StackFrame = _StackTrace.GetFrame(0)
+            PO_ErrMsg = ex.Message & Chr(13) & Chr(10) & Chr(13) & Chr(10) & _StackFrame.GetMethod.ReflectedType.ToString & Chr(13) & Chr(10) & _StackFrame.GetMethod.Name
         Finally
             Try
                 If ad Is Nothing = False Then ad.Dispose()
