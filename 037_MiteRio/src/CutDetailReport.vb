@@ -1072,22 +1072,22 @@ Module CutDetailReport
 
             _key.Add(_key_Base & "Hyoji_1")
             _lbl.Add("表示項目１行目")
-            Dim strConmaJoin As String = ""
+            Dim strCommaJoin As String = ""
             ' Each ID is followed by a comma, for example "伝票No,,品名," with a blank middle column.
             ' SetUserJoken relies on the trailing comma when it drops the last empty piece, and
             ' empty IDs keep their column position.
             For intLoop As Integer = 0 To PI_Joken.DisplayLine1Items.Count - 1
-                strConmaJoin = strConmaJoin & PI_Joken.DisplayLine1Items(intLoop).ID & ","
+                strCommaJoin = strCommaJoin & PI_Joken.DisplayLine1Items(intLoop).ID & ","
             Next
-            _val.Add(strConmaJoin)
+            _val.Add(strCommaJoin)
 
             _key.Add(_key_Base & "Hyoji_2")
             _lbl.Add("表示項目２行目")
-            strConmaJoin = ""
+            strCommaJoin = ""
             For intLoop As Integer = 0 To PI_Joken.DisplayLine2Items.Count - 1
-                strConmaJoin = strConmaJoin & PI_Joken.DisplayLine2Items(intLoop).ID & ","
+                strCommaJoin = strCommaJoin & PI_Joken.DisplayLine2Items(intLoop).ID & ","
             Next
-            _val.Add(strConmaJoin)
+            _val.Add(strCommaJoin)
 
             _key.Add(_key_Base & "DenNoFr")
             _lbl.Add("伝票NoFrom")
