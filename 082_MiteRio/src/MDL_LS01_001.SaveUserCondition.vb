@@ -508,14 +508,14 @@ Partial Module MDL_LS01_001
                             udtERR = gcnnMain.RunSql(strSQL.ToString, 0)
                             ' A failed insert ends the save with the insert message. Later
                             ' settings in the list are not written.
-                            If udtERR = 0 Then
+                            If udtERR = Com01Def.Com01Err.Ok Then
                             Else
                                 PO_ErrMsg = "運用設定マスタの追加に失敗しました。"
                                 Exit Try
                             End If
 
 
-                        ElseIf udtERR <> 0 Then
+                        ElseIf udtERR <> Com01Def.Com01Err.Ok Then
                             ' An update error, as opposed to a zero row count, ends the save with
                             ' the update message.
                             PO_ErrMsg = "運用設定マスタの更新に失敗しました。"
