@@ -1369,11 +1369,11 @@ Module MDL_LU02_001
                     strSql.AppendLine(")")
 
                     comRtn = gcnnMain.RunSql(strSql.ToString, 0)
-                    If comRtn <> 0 Then
+                    If comRtn <> Com01Def.Com01Err.Ok Then
                         PO_ErrMsg = "運用設定マスタの追加に失敗しました。"
                         Exit Try
                     End If
-                ElseIf comRtn <> 0 Then
+                ElseIf comRtn <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "運用設定マスタの更新に失敗しました。"
                     Exit Try
                 End If
