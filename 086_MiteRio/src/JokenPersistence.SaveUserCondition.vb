@@ -513,13 +513,13 @@ Partial Module JokenPersistence
                     errStatus = gcnnMain.RunSql(strSql.ToString, 0)
                     ' Exit Try stops at the first failing key. Keys saved earlier in the loop are
                     ' not undone by this function.
-                    If errStatus <> 0 Then
+                    If errStatus <> Com01Def.Com01Err.Ok Then
                         PO_ErrMsg = "運用設定マスタの追加に失敗しました。"
                         Exit Try
                     End If
 
                     '更新に失敗した場合、エラー出力
-                ElseIf errStatus <> 0 Then
+                ElseIf errStatus <> Com01Def.Com01Err.Ok Then
                     ' This is reached only when the UPDATE itself returned a nonzero status. A
                     ' successful UPDATE that affects exactly one row skips both branches.
                     PO_ErrMsg = "運用設定マスタの更新に失敗しました。"
