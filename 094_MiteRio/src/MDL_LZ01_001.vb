@@ -1622,14 +1622,14 @@ Module MDL_LZ01_001
                     sbSql.AppendLine(")")
                     Dim insCnt As Integer = 0
                     frr = gcnnMain.RunSql(sbSql.ToString, insCnt)
-                    If frr = 0 Then
+                    If frr = Com01Def.Com01Err.Ok Then
                         Continue For
                     End If
                     PO_ErrMsg = "運用設定マスタの追加に失敗しました。"
                     Exit Try
                 End If
                 ' Any failure stops at that key and returns -255.
-                If frr <> 0 Then
+                If frr <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "運用設定マスタの更新に失敗しました。"
                     Exit Try
                 End If
