@@ -1328,8 +1328,7 @@ Exit_Renamed:
     ''' </summary>
     Private Function CalcArariRituStr(ByVal PI_Zeioff As Decimal, ByRef PI_GenZeioff As Decimal) As String
         If PI_Zeioff = 0 Then
-            Dim respone As String = ""
-            Return respone
+            Return ""
         End If
         Return COM07_RoundDecimal((PI_Zeioff - PI_GenZeioff) / PI_Zeioff * 100, 0, Com07_RoundKbn.Down, False) & "%"
     End Function
