@@ -1257,7 +1257,7 @@ Module MDL_LZ01_001
         Dim updCnt As Integer
         Dim rtnCd As Integer
         Dim sbSql As New System.Text.StringBuilder
-        Dim frr As Com01Def.Com01Err
+        Dim comRtn As Com01Def.Com01Err
         Dim ds As DataSet = Nothing
         Dim keyList As New List(Of String)
         Dim nmList As New List(Of String)
@@ -1291,8 +1291,8 @@ Module MDL_LZ01_001
             sbSql.AppendLine(" KAISYA_CD = '" & gstrKaiCd & "' ")
 
             ds = New DataSet
-            frr = gcnnMain.ExecuteAdapter(sbSql.ToString, ds, "")
-            If frr < 0 Then
+            comRtn = gcnnMain.ExecuteAdapter(sbSql.ToString, ds, "")
+            If comRtn < 0 Then
                 PO_ErrMsg = "運用設定マスタのロックに失敗しました。"
                 Exit Try
             End If
@@ -1598,8 +1598,8 @@ Module MDL_LZ01_001
                 sbSql.AppendLine(" TAN_CD = '' AND ")
                 sbSql.AppendLine(" PG_ID = 'LZ01' AND ")
                 sbSql.AppendLine(" KAISYA_CD = '" & gstrKaiCd & "' ")
-                frr = gcnnMain.RunSql(sbSql.ToString, updCnt)
-                If frr = Com01Def.Com01Err.Ok And Not updCnt = 1 Then
+                comRtn = gcnnMain.RunSql(sbSql.ToString, updCnt)
+                If comRtn = Com01Def.Com01Err.Ok And Not updCnt = 1 Then
                     '追加
                     sbSql.Length = 0
                     sbSql.AppendLine("INSERT INTO C15_UNYO ")
@@ -1621,15 +1621,15 @@ Module MDL_LZ01_001
                     sbSql.AppendLine("'" & gstrInpMan & "' ")
                     sbSql.AppendLine(")")
                     Dim insCnt As Integer = 0
-                    frr = gcnnMain.RunSql(sbSql.ToString, insCnt)
-                    If frr = Com01Def.Com01Err.Ok Then
+                    comRtn = gcnnMain.RunSql(sbSql.ToString, insCnt)
+                    If comRtn = Com01Def.Com01Err.Ok Then
                         Continue For
                     End If
                     PO_ErrMsg = "運用設定マスタの追加に失敗しました。"
                     Exit Try
                 End If
                 ' Any failure stops at that key and returns -255.
-                If frr <> Com01Def.Com01Err.Ok Then
+                If comRtn <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "運用設定マスタの更新に失敗しました。"
                     Exit Try
                 End If
