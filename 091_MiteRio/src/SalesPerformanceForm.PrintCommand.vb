@@ -21,7 +21,7 @@ Partial Public Class SalesPerformanceForm
             'プリンタ名を保存して読み込み
             Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", Me.cboPrinter.SelectedItem.Text)
             Dim strPrinterNm As String = ""
-            Dim blnPreview As Boolean = False
+            Dim blnUseDefault As Boolean = False
             Dim adr As String = ""
 
             ' The name is read back from the ini file just written, so strPrinterNm is the stored
@@ -32,7 +32,7 @@ Partial Public Class SalesPerformanceForm
             Dim strCheckPrinter As String = ""
 
             ' When this returns an empty string, adr is taken as the printer instead.
-            strCheckPrinter = Com02_CheckWanPrinter(strPrinterNm, adr, blnPreview)
+            strCheckPrinter = Com02_CheckWanPrinter(strPrinterNm, adr, blnUseDefault)
             If strCheckPrinter = "" Then
                 '「使えるプリンタが無ければ、選択されたプリンタで、ダメならメッセージ表示 
                 strCheckPrinter = adr
