@@ -22,7 +22,7 @@ Partial Public Class SalesPerformanceForm
             Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", Me.cboPrinter.SelectedItem.Text)
             Dim strPrinterNm As String = ""
             Dim blnUseDefault As Boolean = False
-            Dim adr As String = ""
+            Dim strDefPrinterNm As String = ""
 
             ' The name is read back from the ini file just written, so strPrinterNm is the stored
             ' value, not the combo item itself.
@@ -31,11 +31,11 @@ Partial Public Class SalesPerformanceForm
             'プリンタチェック
             Dim strCheckPrinter As String = ""
 
-            ' When this returns an empty string, adr is taken as the printer instead.
-            strCheckPrinter = Com02_CheckWanPrinter(strPrinterNm, adr, blnUseDefault)
+            ' When this returns an empty string, strDefPrinterNm is taken as the printer instead.
+            strCheckPrinter = Com02_CheckWanPrinter(strPrinterNm, strDefPrinterNm, blnUseDefault)
             If strCheckPrinter = "" Then
                 '「使えるプリンタが無ければ、選択されたプリンタで、ダメならメッセージ表示 
-                strCheckPrinter = adr
+                strCheckPrinter = strDefPrinterNm
 
                 ' Only direct printing is stopped for lack of a printer; a preview still goes
                 ' ahead with an empty printer name.
