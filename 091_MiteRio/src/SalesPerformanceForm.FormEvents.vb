@@ -51,11 +51,11 @@ Partial Public Class SalesPerformanceForm
             End If
 
             '   ワン帳票用に同一のプリンタがあればワン帳票用を優先する
-            Dim pstrOutJanArg As String = ""
+            Dim pstrDefPrinterNm As String = ""
             Dim pblnNoWanPrinter As Boolean = False
 
             'ワンプリンタの存在確認には直前に選択したプリンタを指定する
-            strPrinterNmTmpWan = Com02.Com02_CheckWanPrinter(strPrinterNmTmp, pstrOutJanArg, pblnNoWanPrinter)
+            strPrinterNmTmpWan = Com02.Com02_CheckWanPrinter(strPrinterNmTmp, pstrDefPrinterNm, pblnNoWanPrinter)
 
             'プリンタリスト取得
             Dim pstrInputPrinters() As String = FK04.FK04_GetPrinter(pstrInputPrintNm)
