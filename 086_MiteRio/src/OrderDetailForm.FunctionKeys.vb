@@ -438,7 +438,7 @@ Partial Public Class OrderDetailForm
 
             '前回使用したプリンタ名を取得
             Dim strIniValue As String = ""
-            Dim b As Boolean = False
+            Dim blnUseDefault As Boolean = False
             Dim sPrtDefault As String = ""
             Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", strIniValue)
 
@@ -447,7 +447,7 @@ Partial Public Class OrderDetailForm
 
             ' If the printer saved from the last run cannot be used, fall back to sPrtDefault.
             ' Only a real print needs a printer; a preview can go ahead without one.
-            strPrinterName = Com02.Com02_CheckWanPrinter(strIniValue, sPrtDefault, b)
+            strPrinterName = Com02.Com02_CheckWanPrinter(strIniValue, sPrtDefault, blnUseDefault)
             If strPrinterName = "" Then
                 strPrinterName = sPrtDefault
 
