@@ -569,13 +569,13 @@ Public Class TorihikiDailySummaryForm
             Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", cboPrinter.SelectedItem.Text)
 
             Dim strPrinter As String = ""
-            Dim blnWan As Boolean = False
+            Dim blnUseDefault As Boolean = False
             Dim strDefPrinter As String = ""
             '前回選択されていたプリンタ情報を取得
             Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", strPrinter)
 
             Dim strWanPrinter As String = ""
-            strWanPrinter = Com02.Com02_CheckWanPrinter(strPrinter, strDefPrinter, blnWan)
+            strWanPrinter = Com02.Com02_CheckWanPrinter(strPrinter, strDefPrinter, blnUseDefault)
 
             ' If no usable name comes back, strDefPrinter is used. With that also empty, printing
             ' stops here unless preview is on; the preview is still allowed without a printer.
