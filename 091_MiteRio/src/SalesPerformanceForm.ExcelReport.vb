@@ -30,7 +30,7 @@ Partial Public Class SalesPerformanceForm
         Dim gnkrtr2 As String = ""
         ' Return value stays -255 unless the whole With block completes; exceptions and cancels
         ' both return -255.
-        Dim blnk As Integer = -1 * (255)
+        Dim intRtn As Integer = -1 * (255)
         Dim w_outRow As Integer
         Dim i As Integer
         Dim w_pg_cnt As Integer = 0
@@ -427,7 +427,7 @@ Partial Public Class SalesPerformanceForm
                     If MDL_LU43_Main.m_frmSyori.CancelClicked = True Then
                         errExit = "処理を中止しました。"
                         ' Exit Try skips the Page.End and Report.End in the With block; Finally
-                        ' closes them instead. blnk is never set to 0.
+                        ' closes them instead. intRtn is never set to 0.
                         Exit Try
                     End If
                 Next
@@ -563,7 +563,7 @@ Partial Public Class SalesPerformanceForm
             End With
             ' Reached only when the loop and the final cancel check finish without Exit Try or an
             ' exception.
-            blnk = 0
+            intRtn = 0
 
         Catch ex As Exception
             ' Frame 0 of a new StackTrace is PrintData itself. The message therefore names this
@@ -588,7 +588,7 @@ Partial Public Class SalesPerformanceForm
             End If
         End Try
 
-        Return blnk
+        Return intRtn
 
     End Function
 
