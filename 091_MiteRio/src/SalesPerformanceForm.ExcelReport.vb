@@ -26,8 +26,8 @@ Partial Public Class SalesPerformanceForm
         Dim w_keycd2 As String = ""
         Dim w_keynm2 As String = ""
 
-        Dim gnkrtr1 As String = ""
-        Dim gnkrtr2 As String = ""
+        Dim strArariRitu1 As String = ""
+        Dim strArariRitu2 As String = ""
         ' Return value stays -255 unless the whole With block completes; exceptions and cancels
         ' both return -255.
         Dim intRtn As Integer = -1 * (255)
@@ -223,9 +223,9 @@ Partial Public Class SalesPerformanceForm
                         .Cell("**純売上額1", 0, w_outRow).Value = CType(sem_DataTable.Rows(i).Item("JUNURI_1"), Decimal)         '純売上額１
                         ' Str gives non-negative numbers a leading space, so the ratio goes into
                         ' the cell as text, not as a number.
-                        gnkrtr1 = Str(CalcArariRitu(CType(sem_DataTable.Rows(i).Item("JUNURI_1"), Decimal), CType(sem_DataTable.Rows(i).Item("GENKA_1"), Decimal)))      '粗利率
-                        gnkrtr1 = Com06.ToEffectiveDigit_Zero(gnkrtr1, 1)
-                        .Cell("**粗利率1", 0, w_outRow).Value = gnkrtr1
+                        strArariRitu1 = Str(CalcArariRitu(CType(sem_DataTable.Rows(i).Item("JUNURI_1"), Decimal), CType(sem_DataTable.Rows(i).Item("GENKA_1"), Decimal)))      '粗利率
+                        strArariRitu1 = Com06.ToEffectiveDigit_Zero(strArariRitu1, 1)
+                        .Cell("**粗利率1", 0, w_outRow).Value = strArariRitu1
                         ' Gross profit is net sales minus cost. For example, 10,000 - 7,500 gives
                         ' 2,500.
                         .Cell("**粗利額1", 0, w_outRow).Value = Decimal.Subtract(CType(sem_DataTable.Rows(i).Item("JUNURI_1"), Decimal), CType(sem_DataTable.Rows(i).Item("GENKA_1"), Decimal))
@@ -235,9 +235,9 @@ Partial Public Class SalesPerformanceForm
                         .Cell("**値引額2", 0, w_outRow).Value = CType(sem_DataTable.Rows(i).Item("NEBIKI_2"), Decimal)           '値引額２
                         .Cell("**経費額2", 0, w_outRow).Value = CType(sem_DataTable.Rows(i).Item("KEIHI_2"), Decimal)            '経費額２
                         .Cell("**純売上額2", 0, w_outRow).Value = CType(sem_DataTable.Rows(i).Item("JUNURI_2"), Decimal)         '純売上額２
-                        gnkrtr2 = Str(CalcArariRitu(CType(sem_DataTable.Rows(i).Item("JUNURI_2"), Decimal), CType(sem_DataTable.Rows(i).Item("GENKA_2"), Decimal)))      '粗利率
-                        gnkrtr2 = Com06.ToEffectiveDigit_Zero(gnkrtr2, 1)
-                        .Cell("**粗利率2", 0, w_outRow).Value = gnkrtr2
+                        strArariRitu2 = Str(CalcArariRitu(CType(sem_DataTable.Rows(i).Item("JUNURI_2"), Decimal), CType(sem_DataTable.Rows(i).Item("GENKA_2"), Decimal)))      '粗利率
+                        strArariRitu2 = Com06.ToEffectiveDigit_Zero(strArariRitu2, 1)
+                        .Cell("**粗利率2", 0, w_outRow).Value = strArariRitu2
                         .Cell("**粗利額2", 0, w_outRow).Value = Decimal.Subtract(CType(sem_DataTable.Rows(i).Item("JUNURI_2"), Decimal), CType(sem_DataTable.Rows(i).Item("GENKA_2"), Decimal))
 
                         ' Layout 0 has no subtotals, so its rows go straight into m_Total. Layouts
@@ -338,9 +338,9 @@ Partial Public Class SalesPerformanceForm
                         ' 1,000 + 200 + 50 gives 1,250.
                         .Cell("**返品値引額1", 0, w_outRow).Value = Decimal.Add(Decimal.Add(CDec(sem_DataTable.Rows(i).Item("HENHIN_1")), CDec(sem_DataTable.Rows(i).Item("NEBIKI_1"))), CDec(sem_DataTable.Rows(i).Item("KEIHI_1")))    '返品値引額１
                         .Cell("**純売上額1", 0, w_outRow).Value = CType(sem_DataTable.Rows(i).Item("JUNURI_1"), Decimal)         '純売上額１
-                        gnkrtr1 = Str(CalcArariRitu(CType(sem_DataTable.Rows(i).Item("JUNURI_1"), Decimal), CType(sem_DataTable.Rows(i).Item("GENKA_1"), Decimal)))      '粗利率
-                        gnkrtr1 = Com06.ToEffectiveDigit_Zero(gnkrtr1, 1)
-                        .Cell("**粗利率1", 0, w_outRow).Value = gnkrtr1
+                        strArariRitu1 = Str(CalcArariRitu(CType(sem_DataTable.Rows(i).Item("JUNURI_1"), Decimal), CType(sem_DataTable.Rows(i).Item("GENKA_1"), Decimal)))      '粗利率
+                        strArariRitu1 = Com06.ToEffectiveDigit_Zero(strArariRitu1, 1)
+                        .Cell("**粗利率1", 0, w_outRow).Value = strArariRitu1
                         .Cell("**粗利額1", 0, w_outRow).Value = Decimal.Subtract(CType(sem_DataTable.Rows(i).Item("JUNURI_1"), Decimal), CType(sem_DataTable.Rows(i).Item("GENKA_1"), Decimal))
 
                         .Cell("**総売上員数2", 0, w_outRow).Value = CType(sem_DataTable.Rows(i).Item("URIAGESU_2"), Decimal)     '総売上員数２
@@ -352,10 +352,10 @@ Partial Public Class SalesPerformanceForm
                         .Cell("**総売上額2", 0, w_outRow).Value = CType(sem_DataTable.Rows(i).Item("URIAGE_2"), Decimal)         '総売上額２
                         .Cell("**返品値引額2", 0, w_outRow).Value = Decimal.Add(Decimal.Add(CDec(sem_DataTable.Rows(i).Item("HENHIN_2")), CDec(sem_DataTable.Rows(i).Item("NEBIKI_2"))), CDec(sem_DataTable.Rows(i).Item("KEIHI_2")))    '返品値引額２
                         .Cell("**純売上額2", 0, w_outRow).Value = CType(sem_DataTable.Rows(i).Item("JUNURI_2"), Decimal)         '純売上額２
-                        gnkrtr2 = Str(CalcArariRitu(CType(sem_DataTable.Rows(i).Item("JUNURI_2"), Decimal), CType(sem_DataTable.Rows(i).Item("GENKA_2"), Decimal)))      '粗利率
-                        gnkrtr2 = Com06.ToEffectiveDigit_Zero(gnkrtr2, 1)
+                        strArariRitu2 = Str(CalcArariRitu(CType(sem_DataTable.Rows(i).Item("JUNURI_2"), Decimal), CType(sem_DataTable.Rows(i).Item("GENKA_2"), Decimal)))      '粗利率
+                        strArariRitu2 = Com06.ToEffectiveDigit_Zero(strArariRitu2, 1)
 
-                        .Cell("**粗利率2", 0, w_outRow).Value = gnkrtr2
+                        .Cell("**粗利率2", 0, w_outRow).Value = strArariRitu2
                         .Cell("**粗利額2", 0, w_outRow).Value = Decimal.Subtract(CType(sem_DataTable.Rows(i).Item("JUNURI_2"), Decimal), CType(sem_DataTable.Rows(i).Item("GENKA_2"), Decimal))
 
                         ' Layout 1 has no subtotals and adds directly to m_Total. Layouts 3 and 5
