@@ -33,7 +33,7 @@ Partial Public Class SalesPerformanceForm
         Dim intRtn As Integer = -1 * (255)
         Dim w_outRow As Integer
         Dim i As Integer
-        Dim w_pg_cnt As Integer = 0
+        Dim w_SheetFlg As Integer = 0
 
         Try
             ' m_Kei and m_Total live in MDL_LU43_Main and keep their values between runs, so they
@@ -43,9 +43,9 @@ Partial Public Class SalesPerformanceForm
 
             m_outPageCount = 1  '*** 20120410 計*(1頁毎)
 
-            ' w_pg_cnt is not assigned anywhere else in this method. The layout number (0 to 5)
+            ' w_SheetFlg is not assigned anywhere else in this method. The layout number (0 to 5)
             ' that drives every branch below comes back through this call.
-            SelectSheetKind(w_pg_cnt)
+            SelectSheetKind(w_SheetFlg)
             sem_DataTable = _reportData.Tables(0)
 
             With XlsxReport1
@@ -65,7 +65,7 @@ Partial Public Class SalesPerformanceForm
                 .Page.Repeat(1, m_Design_PageRow)
 
                 'Excelヘッダー部設定
-                Tyohyo_Header(w_pg_cnt)
+                Tyohyo_Header(w_SheetFlg)
 
                 m_xlsOutRowCount = m_Design_StartRow
 
@@ -74,7 +74,7 @@ Partial Public Class SalesPerformanceForm
                     ' A key break is a change from the previous row's SYUKEI_CD1. The rows must
                     ' therefore arrive ordered by SYUKEI_CD1, or one key gets several subtotals.
                     ' Row 0 never breaks, because nothing precedes it.
-                    If i <> 0 AndAlso w_keycd1 <> CType(sem_DataTable.Rows(i).Item("SYUKEI_CD1"), String) AndAlso (w_pg_cnt = 4 Or w_pg_cnt = 5) Then
+                    If i <> 0 AndAlso w_keycd1 <> CType(sem_DataTable.Rows(i).Item("SYUKEI_CD1"), String) AndAlso (w_SheetFlg = 4 Or w_SheetFlg = 5) Then
 
                         ' Cell offsets are relative to each named template cell, so the output row
                         ' is taken as a distance from the template rows.
@@ -82,7 +82,7 @@ Partial Public Class SalesPerformanceForm
                         KaiPageNormal(m_Design_Rows,
                                       CType(sem_DataTable.Rows(i).Item("SYUKEI_CD1"), String),
                                       CType(sem_DataTable.Rows(i).Item("SYUKEI_NM1"), String),
-                                      w_pg_cnt,
+                                      w_SheetFlg,
                                       w_outRow,
                                       False)
 
@@ -98,25 +98,25 @@ Partial Public Class SalesPerformanceForm
 
                         ' w_keynm1 still holds the previous group's name here, because it is only
                         ' updated when the current row is written below.
-                        WriteSummarySheet(w_outRow, w_pg_cnt, w_keynm1)
+                        WriteSummarySheet(w_outRow, w_SheetFlg, w_keynm1)
 
                         ' Layouts 4 and 5 pass True here, handing the new key to KaiPageNormal.
                         ' Layouts 2 and 3 instead write key 1 into the data row.
                         KaiPageNormal(m_Design_Rows,
                                       CType(sem_DataTable.Rows(i).Item("SYUKEI_CD1"), String),
                                       CType(sem_DataTable.Rows(i).Item("SYUKEI_NM1"), String),
-                                      w_pg_cnt,
+                                      w_SheetFlg,
                                       w_outRow,
                                       True)
 
-                    ElseIf i <> 0 AndAlso w_keycd1 <> CType(sem_DataTable.Rows(i).Item("SYUKEI_CD1"), String) AndAlso (w_pg_cnt = 2 Or w_pg_cnt = 3) Then
+                    ElseIf i <> 0 AndAlso w_keycd1 <> CType(sem_DataTable.Rows(i).Item("SYUKEI_CD1"), String) AndAlso (w_SheetFlg = 2 Or w_SheetFlg = 3) Then
                         'KEYブレーク
                         w_outRow = (m_xlsOutRowCount - m_xlsTempLate)
 
                         KaiPageNormal(m_Design_Rows,
                                       CType(sem_DataTable.Rows(i).Item("SYUKEI_CD1"), String),
                                       CType(sem_DataTable.Rows(i).Item("SYUKEI_NM1"), String),
-                                      w_pg_cnt,
+                                      w_SheetFlg,
                                       w_outRow,
                                       False)
 
@@ -126,7 +126,7 @@ Partial Public Class SalesPerformanceForm
                             .RowCopy(m_xlsTempLate + r, m_xlsOutRowCount + r)
                         Next
 
-                        WriteSummarySheet(w_outRow, w_pg_cnt, w_keynm1)
+                        WriteSummarySheet(w_outRow, w_SheetFlg, w_keynm1)
 
                         ' Moves past the subtotal block so the current row's data lands below it.
                         m_xlsOutRowCount += m_Design_Rows
@@ -134,14 +134,14 @@ Partial Public Class SalesPerformanceForm
                         KaiPageNormal(m_Design_Rows,
                                       CType(sem_DataTable.Rows(i).Item("SYUKEI_CD1"), String),
                                       CType(sem_DataTable.Rows(i).Item("SYUKEI_NM1"), String),
-                                      w_pg_cnt,
+                                      w_SheetFlg,
                                       w_outRow,
                                       False)
                     Else
                         KaiPageNormal(m_Design_Rows,
                                  CType(sem_DataTable.Rows(i).Item("SYUKEI_CD1"), String),
                                  CType(sem_DataTable.Rows(i).Item("SYUKEI_NM1"), String),
-                                 w_pg_cnt,
+                                 w_SheetFlg,
                                  w_outRow,
                                  False)
                     End If
@@ -149,7 +149,7 @@ Partial Public Class SalesPerformanceForm
 
                     ' Layouts 4 and 5 write key 1 only once, into the named cells at offset 0.
                     ' Later key changes reach KaiPageNormal through the break branch above.
-                    If i = 0 AndAlso (w_pg_cnt = 4 Or w_pg_cnt = 5) Then
+                    If i = 0 AndAlso (w_SheetFlg = 4 Or w_SheetFlg = 5) Then
                         .Cell("**KEYコード1", 0, 0).Value = CType(sem_DataTable.Rows(i).Item("SYUKEI_CD1"), String)
                         .Cell("**KEY名称1", 0, 0).Value = CType(sem_DataTable.Rows(i).Item("SYUKEI_NM1"), String)
                     End If
@@ -162,7 +162,7 @@ Partial Public Class SalesPerformanceForm
 
                     ' Layouts 0, 2 and 4 are the amount layout. Layouts 1, 3 and 5 add quantities
                     ' and weights and merge returns, discounts and expenses into one column.
-                    If w_pg_cnt = 0 Or w_pg_cnt = 4 Or w_pg_cnt = 2 Then
+                    If w_SheetFlg = 0 Or w_SheetFlg = 4 Or w_SheetFlg = 2 Then
                         ' Every amount cell is set to thousands separators with no decimals,
                         ' whatever the template holds.
                         .Cell("**返品額1", 0, w_outRow).Attr.Format = "#,##0"
@@ -179,7 +179,7 @@ Partial Public Class SalesPerformanceForm
                         .Cell("**純売上額2", 0, w_outRow).Attr.Format = "#,##0"
                         .Cell("**粗利額2", 0, w_outRow).Attr.Format = "#,##0"
 
-                        If w_pg_cnt = 2 Then
+                        If w_SheetFlg = 2 Then
                             ' Compared before w_keycd1 is updated below. Key 1 and its top border
                             ' across four cells appear only on the first row of each group, while
                             ' key 2 is written on every row.
@@ -200,7 +200,7 @@ Partial Public Class SalesPerformanceForm
                             w_keynm1 = CType(sem_DataTable.Rows(i).Item("SYUKEI_NM1"), String)
                             w_keycd2 = CType(sem_DataTable.Rows(i).Item("SYUKEI_CD2"), String)
                             w_keynm2 = CType(sem_DataTable.Rows(i).Item("SYUKEI_NM2"), String)
-                        ElseIf w_pg_cnt = 4 Then
+                        ElseIf w_SheetFlg = 4 Then
                             .Cell("**KEYコード2", 0, w_outRow).Value = sem_DataTable.Rows(i).Item("SYUKEI_CD2")
                             .Cell("**KEY名称2", 0, w_outRow).Value = sem_DataTable.Rows(i).Item("SYUKEI_NM2")
                             w_keycd1 = CType(sem_DataTable.Rows(i).Item("SYUKEI_CD1"), String)
@@ -242,7 +242,7 @@ Partial Public Class SalesPerformanceForm
 
                         ' Layout 0 has no subtotals, so its rows go straight into m_Total. Layouts
                         ' 2 and 4 collect into m_Kei between key breaks.
-                        If w_pg_cnt = 0 Then
+                        If w_SheetFlg = 0 Then
                             MDL_LU43_Main.m_Total.TotalUriage_1 += CType(sem_DataTable.Rows(i).Item("URIAGE_1"), Decimal)
                             MDL_LU43_Main.m_Total.TotalHenhin_1 += CType(sem_DataTable.Rows(i).Item("HENHIN_1"), Decimal)
                             MDL_LU43_Main.m_Total.TotalNebiki_1 += CType(sem_DataTable.Rows(i).Item("NEBIKI_1"), Decimal)
@@ -296,7 +296,7 @@ Partial Public Class SalesPerformanceForm
                         .Cell("**純売上額2", 0, w_outRow).Attr.Format = "#,##0"
                         .Cell("**粗利額2", 0, w_outRow).Attr.Format = "#,##0"
 
-                        If w_pg_cnt = 3 Then
+                        If w_SheetFlg = 3 Then
                             ' Same first-row-of-group rule as layout 2: key 1 and its top border
                             ' only when SYUKEI_CD1 changes, key 2 on every row.
                             If w_keycd1 <> CType(sem_DataTable.Rows(i).Item("SYUKEI_CD1"), String) Then
@@ -313,7 +313,7 @@ Partial Public Class SalesPerformanceForm
                             w_keynm1 = CType(sem_DataTable.Rows(i).Item("SYUKEI_NM1"), String)
                             w_keycd2 = CType(sem_DataTable.Rows(i).Item("SYUKEI_CD2"), String)
                             w_keynm2 = CType(sem_DataTable.Rows(i).Item("SYUKEI_NM2"), String)
-                        ElseIf w_pg_cnt = 5 Then
+                        ElseIf w_SheetFlg = 5 Then
                             .Cell("**KEYコード2", 0, w_outRow).Value = sem_DataTable.Rows(i).Item("SYUKEI_CD2")
                             .Cell("**KEY名称2", 0, w_outRow).Value = sem_DataTable.Rows(i).Item("SYUKEI_NM2")
                             w_keycd1 = CType(sem_DataTable.Rows(i).Item("SYUKEI_CD1"), String)
@@ -360,7 +360,7 @@ Partial Public Class SalesPerformanceForm
 
                         ' Layout 1 has no subtotals and adds directly to m_Total. Layouts 3 and 5
                         ' collect into m_Kei.
-                        If w_pg_cnt = 1 Then
+                        If w_SheetFlg = 1 Then
                             MDL_LU43_Main.m_Total.TotalUriagesu_1 += CType(sem_DataTable.Rows(i).Item("URIAGESU_1"), Decimal)
                             MDL_LU43_Main.m_Total.TotalHenhinsu_1 += CType(sem_DataTable.Rows(i).Item("HENHINSU_1"), Decimal)
                             MDL_LU43_Main.m_Total.TotalJunurisu_1 += CType(sem_DataTable.Rows(i).Item("JUNURISU_1"), Decimal)
@@ -434,14 +434,14 @@ Partial Public Class SalesPerformanceForm
 
                 ' Grouped layouts close the last group with a subtotal block and then a grand
                 ' total block. Layouts 0 and 1 write only the grand total.
-                If w_pg_cnt = 4 Or w_pg_cnt = 5 Or w_pg_cnt = 2 Or w_pg_cnt = 3 Then
+                If w_SheetFlg = 4 Or w_SheetFlg = 5 Or w_SheetFlg = 2 Or w_SheetFlg = 3 Then
 
                     ' Uses the last row's keys, because the loop leaves no following row to take
                     ' them from.
                     KaiPageNormal(m_Design_Rows,
                                   w_keycd1,
                                   w_keynm1,
-                                  w_pg_cnt,
+                                  w_SheetFlg,
                                   w_outRow,
                                   False)
 
@@ -450,12 +450,12 @@ Partial Public Class SalesPerformanceForm
                     For j As Integer = 0 To m_Design_Rows - 1
                         .RowCopy(m_xlsTempLate + j, m_xlsOutRowCount + j)
                     Next
-                    If w_pg_cnt = 2 Then
+                    If w_SheetFlg = 2 Then
                         .Cell("**KEY名称1", 0, w_outRow).Attr.LineBottom(BorderStyle.Thin, xlColor.Black)
                         .Cell("**KEY名称1", 1, w_outRow).Attr.LineBottom(BorderStyle.Thin, xlColor.Black)
                         .Cell("**KEY名称1", 2, w_outRow).Attr.LineBottom(BorderStyle.Thin, xlColor.Black)
                         .Cell("**KEY名称1", 3, w_outRow).Attr.LineBottom(BorderStyle.Thin, xlColor.Black)
-                    ElseIf w_pg_cnt = 3 Then
+                    ElseIf w_SheetFlg = 3 Then
                         ' Layout 3 draws its bottom border one row below the block's first row,
                         ' unlike layout 2.
                         .Cell("**KEY名称1", 0, w_outRow + 1).Attr.LineBottom(BorderStyle.Thin, xlColor.Black)
@@ -465,14 +465,14 @@ Partial Public Class SalesPerformanceForm
                     End If
                     ' Without this call, the last group would have no subtotal, since no further
                     ' key change follows it.
-                    WriteSummarySheet(w_outRow, w_pg_cnt, w_keynm1)
+                    WriteSummarySheet(w_outRow, w_SheetFlg, w_keynm1)
 
                     ' The grand total goes in the block after the final subtotal.
                     m_xlsOutRowCount += m_Design_Rows
                     KaiPageNormal(m_Design_Rows,
                                   w_keycd1,
                                   w_keynm1,
-                                  w_pg_cnt,
+                                  w_SheetFlg,
                                   w_outRow,
                                   False)
 
@@ -482,25 +482,25 @@ Partial Public Class SalesPerformanceForm
                         .RowCopy(m_xlsTempLate + j, m_xlsOutRowCount + j)
                     Next
 
-                    If w_pg_cnt = 2 Then
+                    If w_SheetFlg = 2 Then
                         .Cell("**KEY名称1", 0, w_outRow).Attr.LineBottom(BorderStyle.Thin, xlColor.Black)
                         .Cell("**KEY名称1", 1, w_outRow).Attr.LineBottom(BorderStyle.Thin, xlColor.Black)
                         .Cell("**KEY名称1", 2, w_outRow).Attr.LineBottom(BorderStyle.Thin, xlColor.Black)
                         .Cell("**KEY名称1", 3, w_outRow).Attr.LineBottom(BorderStyle.Thin, xlColor.Black)
-                    ElseIf w_pg_cnt = 3 Then
+                    ElseIf w_SheetFlg = 3 Then
                         .Cell("**KEY名称1", 0, w_outRow + 1).Attr.LineBottom(BorderStyle.Thin, xlColor.Black)
                         .Cell("**KEY名称1", 1, w_outRow + 1).Attr.LineBottom(BorderStyle.Thin, xlColor.Black)
                         .Cell("**KEY名称1", 2, w_outRow + 1).Attr.LineBottom(BorderStyle.Thin, xlColor.Black)
                         .Cell("**KEY名称1", 3, w_outRow + 1).Attr.LineBottom(BorderStyle.Thin, xlColor.Black)
                     End If
                     ' Tyohyo_Total writes at the block just copied.
-                    Tyohyo_Total(w_outRow, w_pg_cnt)
+                    Tyohyo_Total(w_outRow, w_SheetFlg)
 
                 Else
                     KaiPageNormal(m_Design_Rows,
                                   w_keycd1,
                                   w_keynm1,
-                                  w_pg_cnt,
+                                  w_SheetFlg,
                                   w_outRow,
                                   False)
 
@@ -510,7 +510,7 @@ Partial Public Class SalesPerformanceForm
                         .RowCopy(m_xlsTempLate + j, m_xlsOutRowCount + j)
                     Next
 
-                    Tyohyo_Total(w_outRow, w_pg_cnt)
+                    Tyohyo_Total(w_outRow, w_SheetFlg)
                 End If
 
                 'テンプレートの行を削除(2ページ目以後)
