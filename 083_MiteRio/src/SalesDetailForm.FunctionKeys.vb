@@ -23,7 +23,7 @@ Partial Public Class SalesDetailForm
 
         Dim frmToujitsuJoken As FRM_LU01_004
 
-        Dim killFrm2 As FRM_COM01_chart
+        Dim frmChart As FRM_COM01_chart
 
         Dim key1Pn() As String
         Dim key1Nm() As String
@@ -209,11 +209,11 @@ Partial Public Class SalesDetailForm
                                        & Com06_DayFmt(m_curJoken.ChgYmdTo) & " ")
             End If
 
-            killFrm2 = New FRM_COM01_chart("売上明細表", titleStr, subTitle.ToString, dtJoutai,
+            frmChart = New FRM_COM01_chart("売上明細表", titleStr, subTitle.ToString, dtJoutai,
                                            System.Windows.Forms.DataVisualization.Charting.SeriesChartType.Column,
                                            key1Code,
                                            cboKey1.Text, key1Pn, key1Nm, barColor)
-            killFrm2.ShowDialog(Me)
+            frmChart.ShowDialog(Me)
             ' Finally re-enables the form after the chart closes.
             Me.Enabled = False
 
