@@ -163,7 +163,7 @@ Partial Public Class ProcessingDetailForm
             Me.Cursor = Cursors.WaitCursor
 
 
-            Dim strDeb As String, nPgHnd As IntPtr
+            Dim strMsg As String, nPgHnd As IntPtr
             Dim errMsg As String = ""
 
             Dim strValue As String  ''起動パラメータ
@@ -179,8 +179,8 @@ Partial Public Class ProcessingDetailForm
                 Exit Sub
             End If
             If ret = 15 Then
-                strDeb = "加工入力画面は表示中です。先に加工入力画面を閉じてください"
-                MessageBox.Show(strDeb, "加工明細表", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                strMsg = "加工入力画面は表示中です。先に加工入力画面を閉じてください"
+                MessageBox.Show(strMsg, "加工明細表", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Exit Sub
             End If
 
