@@ -332,8 +332,8 @@ Partial Public Class FRM_LZ01_001
     Private Function PrintDataGokei() As Integer
         Dim msgText As String = ""
         Dim dt As DataTable
-        Dim tmpKey1 As String = ""
-        Dim tmpKey2 As String = ""
+        Dim prevKey1 As String = ""
+        Dim prevKey2 As String = ""
         Dim brKey1 As Boolean
         Dim brKey2 As Boolean
         PrintDataGokei = -255
@@ -375,20 +375,20 @@ Partial Public Class FRM_LZ01_001
 
             'キーブレイク判定用データ
             'キーにより帳票の並び順が異なるため保持
-            tmpKey1 = "変更感知のためありえないKEY名を設定しています"
-            tmpKey2 = "変更感知のためありえないKEY名を設定しています"
+            prevKey1 = "変更感知のためありえないKEY名を設定しています"
+            prevKey2 = "変更感知のためありえないKEY名を設定しています"
 
             For i As Integer = 0 To dt.Rows.Count - 1
 
                 'KEY1区分のブレイク判定はKEY1とKEY2（他の区分は常に同じ）
-                If tmpKey1 <> CStr(dt.Rows(i)("KEY1_CD")) Then
+                If prevKey1 <> CStr(dt.Rows(i)("KEY1_CD")) Then
                     brKey1 = True
                 Else
                     brKey1 = False
                 End If
                 ' A change in KEY1 also sets brKey2, so a key 1 break always implies a key 2
                 ' break.
-                If tmpKey1 <> CStr(dt.Rows(i)("KEY1_CD")) Or tmpKey2 <> CStr(dt.Rows(i)("KEY2_CD")) Then
+                If prevKey1 <> CStr(dt.Rows(i)("KEY1_CD")) Or prevKey2 <> CStr(dt.Rows(i)("KEY2_CD")) Then
                     brKey2 = True
                 Else
                     brKey2 = False
@@ -399,8 +399,8 @@ Partial Public Class FRM_LZ01_001
                     Return -255
                 End If
 
-                tmpKey1 = dt.Rows(i)("KEY1_CD")
-                tmpKey2 = dt.Rows(i)("KEY2_CD")
+                prevKey1 = dt.Rows(i)("KEY1_CD")
+                prevKey2 = dt.Rows(i)("KEY2_CD")
 
                 m_frmSyori.CountUp(0)
                 ' DoEvents lets the progress form process the cancel click between rows.
