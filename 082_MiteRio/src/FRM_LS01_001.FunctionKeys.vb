@@ -372,7 +372,7 @@ Partial Public Class FRM_LS01_001
 		Dim strErrMsg As String = ""
 		Dim nRet As Integer
 		Dim strPrinterNm_Now As String
-		Dim wanNouhin As String
+		Dim strWanPrinter As String
 
 		Try
 			If spdMain.ActiveSheet.RowCount = 0 Then
@@ -390,13 +390,13 @@ Partial Public Class FRM_LS01_001
 			' The last-used printer name is read from the INI file, under this form's name.
 			Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", strPrinterNm_Now)
 
-			wanNouhin = COM02_CheckWanPrinter(strPrinterNm_Now, strDefPrinter, nDefPrinter)
+			strWanPrinter = COM02_CheckWanPrinter(strPrinterNm_Now, strDefPrinter, nDefPrinter)
 
 			' If the last-used printer is not usable, the default printer is used. Preview is
 			' allowed with no printer, but direct printing needs one.
-			If wanNouhin = "" Then
-				wanNouhin = strDefPrinter
-				If chkPreview.Checked = False And wanNouhin = "" Then
+			If strWanPrinter = "" Then
+				strWanPrinter = strDefPrinter
+				If chkPreview.Checked = False And strWanPrinter = "" Then
 					MessageBox.Show("使えるプリンタがありませんでした。印刷を中止します" & vbCrLf & "プリンタを設定してください", "発注明細表", MessageBoxButtons.OK)
 					Exit Try
 				End If
@@ -404,7 +404,7 @@ Partial Public Class FRM_LS01_001
 
 			' The default printer is switched only for this job. Finally restores
 			' gstrDefaultPrinterNm even after an error.
-			FK01_SetDefaultPrinter(wanNouhin)
+			FK01_SetDefaultPrinter(strWanPrinter)
 
 			If radNouhinAll.Checked Then
 				FK01_WriteOpeLog("印刷", cboJoken.Text & ", " & "発注日:  " & txtDenYmdFr.Text & " ～ " & txtDenYmdTo.Text & ", " & "納入状況: " & radNouhinAll.Text)
@@ -420,7 +420,7 @@ Partial Public Class FRM_LS01_001
 				Exit Try
 			End If
 
-			Dim preview As New FRM_COM01_Preview("発注明細表", gstrMyTmpDirNm & "\発注明細表", wanNouhin)
+			Dim preview As New FRM_COM01_Preview("発注明細表", gstrMyTmpDirNm & "\発注明細表", strWanPrinter)
 			preview.SetDocument(XlsxReport1.GetDocument("発注明細表"))
 
 			If chkPreview.Checked Then
