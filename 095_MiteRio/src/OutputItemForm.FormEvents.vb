@@ -20,7 +20,7 @@ Partial Public Class OutputItemForm
             Dim strPrinterNm As String         'プリンタ名 
             Dim strZenkaiPrinter As String     '前回指定プリンタ名
             Dim strWanPrinterNm As String
-            Dim prINI001() As String
+            Dim strPrinters() As String
 
             'ショートカットキー登録
             CtlDef.SetShortcuts(Me, GcShortcut1, New String() _
@@ -642,11 +642,11 @@ Partial Public Class OutputItemForm
             strWanPrinterNm = Com02.Com02_CheckWanPrinter(strZenkaiPrinter, "", False)
 
             'プリンタ名をセットする
-            prINI001 = FK04.FK04_GetPrinter(strPrinterNm)
+            strPrinters = FK04.FK04_GetPrinter(strPrinterNm)
             ' Each printer name is added as both display text and value. An empty array leaves the
             ' list empty.
-            For i As Integer = 0 To prINI001.Length - 1
-                cboPrinter.AddList(prINI001(i), prINI001(i))
+            For i As Integer = 0 To strPrinters.Length - 1
+                cboPrinter.AddList(strPrinters(i), strPrinters(i))
             Next
 
             If strWanPrinterNm <> "" Then
