@@ -23,7 +23,7 @@ Partial Module JokenPersistence
         Dim intRtn As Integer
 
         Dim sortList As New List(Of MeisaiSortDef)
-        Dim feildNmList As New List(Of String)
+        Dim fieldNmList As New List(Of String)
 
         Dim intCnt As Integer
         Dim strFld As String
@@ -117,38 +117,38 @@ Partial Module JokenPersistence
                 If PI_Joken.ZeiSyutuHou = genmZeiSansyutu.Gyou Then
                     ' Per-line tax. Otherwise, lines with TAX_PROC_FL 2 take JB.KIN as it is, and
                     ' the rest add the lump-sum tax to the pre-tax amount.
-                    feildNmList.Add("(JB.ZEIOFF + JB.ZEI) AS TARGET_KIN") '納品書・見積書 ※表示記号は"印字项目保持"テーブルにて行っている
+                    fieldNmList.Add("(JB.ZEIOFF + JB.ZEI) AS TARGET_KIN") '納品書・見積書 ※表示記号は"印字项目保持"テーブルにて行っている
                 Else
                     '一般請求書
-                    feildNmList.Add("CASE JH.TAX_PROC_FL WHEN " & 2 & " THEN JB.KIN ELSE (JB.ZEIOFF + JB.IKKATUZEI) END AS TARGET_KIN")
+                    fieldNmList.Add("CASE JH.TAX_PROC_FL WHEN " & 2 & " THEN JB.KIN ELSE (JB.ZEIOFF + JB.IKKATUZEI) END AS TARGET_KIN")
                 End If
             Else
-                feildNmList.Add("(JB.ZEIOFF) AS TARGET_KIN")
+                fieldNmList.Add("(JB.ZEIOFF) AS TARGET_KIN")
             End If
-            feildNmList.Add("JB.GEN_ZEIOFF")
-            feildNmList.Add("(JB.ZEIOFF - JB.GEN_ZEIOFF) AS ARARI")
+            fieldNmList.Add("JB.GEN_ZEIOFF")
+            fieldNmList.Add("(JB.ZEIOFF - JB.GEN_ZEIOFF) AS ARARI")
 
             ' ISNULL makes a line with no shipped quantity count its full ordered quantity as
             ' outstanding.
             If PI_Joken.NouhinState = enmJokenNouhin.Zan Or PI_Joken.NeedZanSyukei Then
                 'FEL（残数けい）を計算
-                feildNmList.Add("(JB.SUR - ISNULL(JS.URI_SUR, 0)) AS ZAN_SUR")
+                fieldNmList.Add("(JB.SUR - ISNULL(JS.URI_SUR, 0)) AS ZAN_SUR")
                 ' TARGET_ZAN_KIN is prorated from JB.ZEIOFF whatever the ZeiKomi setting.
-                feildNmList.Add("(JB.INSU - ISNULL(JS.URI_INSU, 0)) AS ZAN_INSU")
-                feildNmList.Add("(JB.JUR - ISNULL(JS.URI_JUR, 0)) AS ZAN_JUR")
+                fieldNmList.Add("(JB.INSU - ISNULL(JS.URI_INSU, 0)) AS ZAN_INSU")
+                fieldNmList.Add("(JB.JUR - ISNULL(JS.URI_JUR, 0)) AS ZAN_JUR")
 
                 '税込みの場合とそうでない場合で計算を行う
-                feildNmList.Add(" CASE JB.SUR WHEN 0 THEN 0 ELSE (JB.ZEIOFF * (JB.SUR - ISNULL(JS.URI_SUR,0)) / JB.SUR) END AS TARGET_ZAN_KIN")
+                fieldNmList.Add(" CASE JB.SUR WHEN 0 THEN 0 ELSE (JB.ZEIOFF * (JB.SUR - ISNULL(JS.URI_SUR,0)) / JB.SUR) END AS TARGET_ZAN_KIN")
                 ' The CASE on JB.SUR avoids dividing by zero. Example: ZEIOFF 10000, SUR 10,
                 ' URI_SUR 4 gives 10000 * 6 / 10 = 6000.
-                feildNmList.Add(" CASE JB.SUR WHEN 0 THEN 0 ELSE (JB.GENKA * (JB.SUR - ISNULL(JS.URI_SUR,0)) / JB.SUR) END AS ZAN_GENKA")
-                feildNmList.Add(" CASE JB.SUR WHEN 0 THEN 0 ELSE (JB.GEN_ZEIOFF * (JB.SUR - ISNULL(JS.URI_SUR,0)) / JB.SUR) END AS ZAN_GEN_ZEIOFF")
+                fieldNmList.Add(" CASE JB.SUR WHEN 0 THEN 0 ELSE (JB.GENKA * (JB.SUR - ISNULL(JS.URI_SUR,0)) / JB.SUR) END AS ZAN_GENKA")
+                fieldNmList.Add(" CASE JB.SUR WHEN 0 THEN 0 ELSE (JB.GEN_ZEIOFF * (JB.SUR - ISNULL(JS.URI_SUR,0)) / JB.SUR) END AS ZAN_GEN_ZEIOFF")
             End If
 
             '（頁内計、頁計、累計用に、明細レベルでの金額と数量を取得）
-            feildNmList.Add("JB.SUR")
-            feildNmList.Add("JB.INSU")
-            feildNmList.Add("JB.JUR")
+            fieldNmList.Add("JB.SUR")
+            fieldNmList.Add("JB.INSU")
+            fieldNmList.Add("JB.JUR")
 
             '印刷項目）
             For intCnt = 0 To MDL_LU06_Main.m_curJoken.Hyoji_1.Count - 1
@@ -157,16 +157,16 @@ Partial Module JokenPersistence
                 ' or spacing is selected twice.
                 strFld = MDL_LU06_Main.m_curJoken.Hyoji_1(intCnt).fieldSQL.Trim
                 If strFld <> "" Then
-                    If feildNmList.IndexOf(strFld) < 0 Then
-                        feildNmList.Add(strFld)
+                    If fieldNmList.IndexOf(strFld) < 0 Then
+                        fieldNmList.Add(strFld)
                     End If
                 End If
             Next
             For intCnt = 0 To MDL_LU06_Main.m_curJoken.Hyoji_2.Count - 1
                 strFld = MDL_LU06_Main.m_curJoken.Hyoji_2(intCnt).fieldSQL.Trim
                 If strFld <> "" Then
-                    If feildNmList.IndexOf(strFld) < 0 Then
-                        feildNmList.Add(strFld)
+                    If fieldNmList.IndexOf(strFld) < 0 Then
+                        fieldNmList.Add(strFld)
                     End If
                 End If
             Next
@@ -175,15 +175,15 @@ Partial Module JokenPersistence
             For intCnt = 0 To sortList.Count - 1
                 strFld = sortList(intCnt).KeyCd_SQL.Trim
                 If strFld.Trim <> "" Then
-                    If feildNmList.IndexOf(strFld) < 0 Then
-                        feildNmList.Add(strFld)
+                    If fieldNmList.IndexOf(strFld) < 0 Then
+                        fieldNmList.Add(strFld)
                     End If
                 End If
 
                 strFld = sortList(intCnt).KeyNm_SQL.Trim
                 If strFld <> "" Then
-                    If feildNmList.IndexOf(strFld) < 0 Then
-                        feildNmList.Add(strFld)
+                    If fieldNmList.IndexOf(strFld) < 0 Then
+                        fieldNmList.Add(strFld)
                     End If
                 End If
             Next
@@ -198,8 +198,8 @@ Partial Module JokenPersistence
             sbSQL.AppendLine(" JH.JDATA_NO, JH.JYU_NO ")
 
             '選択項目（クエリ項目）リストをSELECT句に展開
-            For i As Integer = 0 To feildNmList.Count - 1
-                sbSQL.AppendLine(" ," & feildNmList(i))
+            For i As Integer = 0 To fieldNmList.Count - 1
+                sbSQL.AppendLine(" ," & fieldNmList(i))
             Next
 
             '===================================================
