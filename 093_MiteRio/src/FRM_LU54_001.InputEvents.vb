@@ -640,14 +640,14 @@ Partial Public Class FRM_LU54_001
   Private Function MakeSunpouMoji(ByVal PI_dr As DataRow) As String
 
     Dim blnSunpouHyoji As Integer
-    Dim rogJurKeiFl As FKDef.genmJurKeiFl
+    Dim enmJurKeiFl As FKDef.genmJurKeiFl
     ' The upper bound is 3, so the array holds four elements, one per SUNPOU column.
     Dim decSunpou(3) As Decimal    '入数(受注:個数,入数,丈,長さ)
     Dim strSunpouMoji As String = ""
 
     ' These columns must not be DBNull, since CType of DBNull to Integer or Decimal throws.
     blnSunpouHyoji = CType(PI_dr("SUNPOU_INJI_FL"), Integer)
-    rogJurKeiFl = CType(PI_dr("JUR_KEI_FL"), FKDef.genmJurKeiFl)
+    enmJurKeiFl = CType(PI_dr("JUR_KEI_FL"), FKDef.genmJurKeiFl)
 
     If blnSunpouHyoji = 0 Then
       decSunpou(0) = CType(PI_dr("SUNPOU_1"), Decimal)
@@ -685,7 +685,7 @@ Partial Public Class FRM_LU54_001
 
       ' Coil rows take " xC" in place of the fourth size, appended even when no other size was
       ' added.
-      If rogJurKeiFl = FKDef.genmJurKeiFl.Coil Then
+      If enmJurKeiFl = FKDef.genmJurKeiFl.Coil Then
         strSunpouMoji &= " xC"
       Else
         If strSunpouMoji <> "" Then
