@@ -1349,7 +1349,7 @@ Exit_Renamed:
         Dim intJokenRtn As Integer
         Dim strSQL As New System.Text.StringBuilder
         Dim cnt As Integer
-        Dim udpret As Com01Def.Com01Err
+        Dim comRtn As Com01Def.Com01Err
         Dim ds As DataSet = Nothing
 
         Dim aryUnyoKey As New List(Of String)
@@ -1377,8 +1377,8 @@ Exit_Renamed:
             strSQL.AppendLine(" KAISYA_CD = '" & gstrKaiCd & "' ")
 
             ds = New DataSet
-            udpret = gcnnMain.ExecuteAdapter(strSQL.ToString, ds, "")
-            If udpret < 0 Then
+            comRtn = gcnnMain.ExecuteAdapter(strSQL.ToString, ds, "")
+            If comRtn < 0 Then
                 PO_ErrMsg = "運用設定マスタのロックに失敗しました。"
                 GoTo Exit_Renamed
             End If
@@ -1735,8 +1735,8 @@ Exit_Renamed:
                 strSQL.AppendLine(" PG_ID = '" & "LU03" & "' AND ")
                 strSQL.AppendLine(" KAISYA_CD = '" & gstrKaiCd & "' ")
 
-                udpret = gcnnMain.RunSql(strSQL.ToString, cnt)
-                If udpret = Com01Def.Com01Err.Ok And Not cnt = 1 Then
+                comRtn = gcnnMain.RunSql(strSQL.ToString, cnt)
+                If comRtn = Com01Def.Com01Err.Ok And Not cnt = 1 Then
                     'レコードがない場合
                     strSQL.Length = 0
                     strSQL.AppendLine("INSERT INTO C15_UNYO ")
@@ -1758,12 +1758,12 @@ Exit_Renamed:
                     strSQL.AppendLine("'" & gstrInpMan & "' ")
                     strSQL.AppendLine(")")
                     Dim insCnt As Integer = 0
-                    udpret = gcnnMain.RunSql(strSQL.ToString, insCnt)
-                    If udpret <> Com01Def.Com01Err.Ok Then
+                    comRtn = gcnnMain.RunSql(strSQL.ToString, insCnt)
+                    If comRtn <> Com01Def.Com01Err.Ok Then
                         PO_ErrMsg = "運用設定マスタの追加に失敗しました。"
                         GoTo Exit_Renamed
                     End If
-                ElseIf udpret <> Com01Def.Com01Err.Ok Then
+                ElseIf comRtn <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "運用設定マスタの更新に失敗しました。"
                     GoTo Exit_Renamed
                 End If
