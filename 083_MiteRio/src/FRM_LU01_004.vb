@@ -9,7 +9,7 @@ Public Class FRM_LU01_004
         Dim errMessage As String = ""
         Try
             ' Any value other than Kin selects 粗利順.
-            If MDL_LU01_Main.m_Chart_Sort = MDL_LU01_Main.ChertSort.Kin Then
+            If MDL_LU01_Main.m_Chart_Sort = MDL_LU01_Main.ChartSort.Kin Then
                 Me.radSort_Kin.Checked = True
             Else
                 Me.radSort_Ara.Checked = True
@@ -54,9 +54,9 @@ Public Class FRM_LU01_004
         Dim errMessage As String = ""
         Try
             If Me.radSort_Kin.Checked Then
-                MDL_LU01_Main.m_Chart_Sort = MDL_LU01_Main.ChertSort.Kin
+                MDL_LU01_Main.m_Chart_Sort = MDL_LU01_Main.ChartSort.Kin
             Else
-                MDL_LU01_Main.m_Chart_Sort = MDL_LU01_Main.ChertSort.Ara
+                MDL_LU01_Main.m_Chart_Sort = MDL_LU01_Main.ChartSort.Ara
             End If
 
             ' Value is nullable; an empty box throws here, the catch shows the message and the

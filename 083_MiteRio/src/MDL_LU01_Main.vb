@@ -44,11 +44,11 @@ Module MDL_LU01_Main
     Public m_curJoken As CellDefinitions.Joken
     Public m_ExcelTemplateNm As String
     Public m_defaultJoken As New List(Of String)
-    Public Enum ChertSort
+    Public Enum ChartSort
         Kin = 0
         Ara
     End Enum
-    Public m_Chart_Sort As ChertSort = ChertSort.Kin
+    Public m_Chart_Sort As ChartSort = ChartSort.Kin
     Public m_Chart_Rank As Integer = 10
 
     '==============================================================

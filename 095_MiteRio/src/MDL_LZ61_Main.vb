@@ -40,7 +40,7 @@ Module MDL_LZ61_Main
     Public m_ExcelTemplateNm As String
     Public m_frmSyori As FRM_COM09_001 = Nothing
 
-    Public m_Chart_Sort As ChertSort = ChertSort.Kin
+    Public m_Chart_Sort As ChartSort = ChartSort.Kin
     Public m_Chart_Rank As Integer = 10
     Public Sub Main()
         Const C_MSGBOX_TITLE As String = "生産明細表"
@@ -173,7 +173,7 @@ Module MDL_LZ61_Main
         End Sub
     End Structure
 
-    Public Enum ChertSort
+    Public Enum ChartSort
         Kin
         Ara
     End Enum
