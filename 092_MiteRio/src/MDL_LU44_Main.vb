@@ -66,7 +66,7 @@ Module MDL_LU44_Main
     ''' </summary>
     <STAThread()>
     Public Sub Main()
-        Dim strExeptionString As String = ""
+        Dim strExceptionString As String = ""
         Dim mutexName As String
         Dim bGetMutex As Boolean = False
 
@@ -105,7 +105,7 @@ Module MDL_LU44_Main
 
             ' 初期処理(取引データ使用)
             FK01.gstrPgID = C_PG_ID
-            If FK01.FK01_Initialize(True, strExeptionString) <> Com01Def.Com01Err.Ok Then
+            If FK01.FK01_Initialize(True, strExceptionString) <> Com01Def.Com01Err.Ok Then
                 ' エラーメッセージがある場合、メッセージを表示する（暫定）
                 Exit Sub
             End If
@@ -126,7 +126,7 @@ Module MDL_LU44_Main
             ' Frame 0 of a new StackTrace is Main itself, not where the exception was thrown.
             Dim trace As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
 
-            strExeptionString = ex.Message & vbNewLine & _
+            strExceptionString = ex.Message & vbNewLine & _
                                 vbNewLine & _
                                 trace.GetMethod.ToString()
             Exit Sub
@@ -134,9 +134,9 @@ Module MDL_LU44_Main
         Finally
             ' Exit Sub in the Catch block and after a failed initialization still passes through
             ' here, so the message is shown and the mutex released on every path.
-            If strExeptionString <> "" Then
+            If strExceptionString <> "" Then
                 ' エラーメッセージがある場合、メッセージを表示する（暫定）
-                MessageBox.Show(strExeptionString, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                MessageBox.Show(strExceptionString, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             End If
             ' Only the owning process may release the mutex; releasing one that is not owned
             ' throws.
