@@ -191,13 +191,13 @@ Partial Public Class SalesPerformanceForm
 
     '=========================================================================
     '処 理 名：初期表示処理
-    '関 数 名：FRM_LU41_001_Load
+    '関 数 名：FRM_LU43_001_Load
     '引    数： sender   - イベントの発生元
     '         ： e       - イベントのデータ
     '戻 り 値：なし
     '処理説明：フォームロード時処理
     '=========================================================================
-    Private Sub FRM_LU41_001_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FRM_LU43_001_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim strErrMsg As String = ""                                        'エラーメッセージ
 
         Try
@@ -225,13 +225,13 @@ Partial Public Class SalesPerformanceForm
 
     '=========================================================================
     '処 理 名：終了処理
-    '関 数 名：FRM_LU41_001_FormClosing
+    '関 数 名：FRM_LU43_001_FormClosing
     '引    数：sender()         ByVal As System.Object， _
     '          e As ()          ByVal As System.Windows.Forms.FormClosingEventArgs
     '戻 り 値：なし
     '処理説明：フォームクローズ時処理
     '=========================================================================
-    Private Sub FRM_LU41_001_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub FRM_LU43_001_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         FK01.FK01_WriteOpeLog("終了", "")       '操作ログ
 
         'ウィンドウの状態保存
@@ -255,12 +255,12 @@ Partial Public Class SalesPerformanceForm
 
     '=========================================================================
     '処 理 名：KeyDownイベント
-    '関 数 名：FRM_LU41_001_KeyDown
+    '関 数 名：FRM_LU43_001_KeyDown
     '引    数：なし
     '戻 り 値：なし
     '処理説明：キー押下時処理
     '=========================================================================
-    Private Sub FRM_LU41_001_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub FRM_LU43_001_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
 
         'ComboBox EditBox がドロップダウンしているときは何もしない
         If GetCustomControlIsDroppedDown(Me.ActiveControl) Then
