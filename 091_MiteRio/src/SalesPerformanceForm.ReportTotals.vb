@@ -319,11 +319,11 @@ Partial Public Class SalesPerformanceForm
     '----------------------------
     '◆出力処理(種類）
     '----------------------------
-    Private Function SelectSheetKind(ByRef PI_SheetFlg As Integer) As Integer
+    Private Function SelectSheetKind(ByRef PO_SheetFlg As Integer) As Integer
 
         ' Sets the design rows, page row, start row, template number and sheet name from the
         ' report format, the page-break option and the period option. It also hands the layout
-        ' flag back through PI_SheetFlg for Tyohyo_Total.
+        ' flag back through PO_SheetFlg for Tyohyo_Total.
         With m_Joken
 
             ' SequentialSummary, Tanto and Toksk share the plain 1-dimension sheet. It uses 2
@@ -352,7 +352,7 @@ Partial Public Class SalesPerformanceForm
                 m_xlsTempLate = 53
                 ' Tyohyo_Total chooses its cells from this number. Changing it here needs the
                 ' matching Case there, or no total row is written.
-                PI_SheetFlg = 0
+                PO_SheetFlg = 0
 
             ' The product 1-dimension sheet uses 3 design rows and starts one row lower than the
             ' plain one, at 10 instead of 9. It sets flag 1 and also ignores KaiSheet.
@@ -371,7 +371,7 @@ Partial Public Class SalesPerformanceForm
 
                 '◆1次元
                 m_xlsTempLate = 53
-                PI_SheetFlg = 1
+                PO_SheetFlg = 1
 
             ' TanSeq and TanToksk use the 2-dimension sheets, and KaiSheet chooses between them.
             ' With page breaks it is flag 4, a page row of 53 and a start row of 10. Without them
@@ -393,7 +393,7 @@ Partial Public Class SalesPerformanceForm
 
                     m_xlsTempLate = 53
                     ' Page-break 2-dimension layout, handled by Case 4 in Tyohyo_Total.
-                    PI_SheetFlg = 4
+                    PO_SheetFlg = 4
 
                 Else
                     '◆2次元(改ページなし)
@@ -412,7 +412,7 @@ Partial Public Class SalesPerformanceForm
                     ' Same value as m_Design_PageRow, as in every branch.
                     m_xlsTempLate = 60
                     ' Continuous 2-dimension layout, handled by Case 2 in Tyohyo_Total.
-                    PI_SheetFlg = 2
+                    PO_SheetFlg = 2
 
                 End If
 
@@ -436,7 +436,7 @@ Partial Public Class SalesPerformanceForm
 
                     m_xlsTempLate = 53
                     ' Product page-break layout, handled by Case 5.
-                    PI_SheetFlg = 5
+                    PO_SheetFlg = 5
 
                 Else
                     '◆2次元(改ページなし)
@@ -452,14 +452,14 @@ Partial Public Class SalesPerformanceForm
 
                     m_xlsTempLate = 60
                     ' Product continuous layout, handled by Case 3.
-                    PI_SheetFlg = 3
+                    PO_SheetFlg = 3
 
                 End If
             End If
 
         End With
 
-        ' Always 0. The outcome is carried in the fields and in PI_SheetFlg, not in the return
+        ' Always 0. The outcome is carried in the fields and in PO_SheetFlg, not in the return
         ' value.
         Return 0
     End Function
