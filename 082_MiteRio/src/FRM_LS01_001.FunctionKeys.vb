@@ -385,12 +385,12 @@ Partial Public Class FRM_LS01_001
 			Me.Cursor = Cursors.WaitCursor
 
 			strPrinterNm_Now = ""
-			Dim nDefPrinter As Boolean = False
+			Dim blnUseDefault As Boolean = False
 			Dim strDefPrinter As String = ""
 			' The last-used printer name is read from the INI file, under this form's name.
 			Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", strPrinterNm_Now)
 
-			strWanPrinter = COM02_CheckWanPrinter(strPrinterNm_Now, strDefPrinter, nDefPrinter)
+			strWanPrinter = COM02_CheckWanPrinter(strPrinterNm_Now, strDefPrinter, blnUseDefault)
 
 			' If the last-used printer is not usable, the default printer is used. Preview is
 			' allowed with no printer, but direct printing needs one.
