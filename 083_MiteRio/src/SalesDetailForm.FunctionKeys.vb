@@ -445,7 +445,7 @@ Partial Public Class SalesDetailForm
     '-----------------------------------------------------------------------
     Protected Overrides Sub SubF10Syori()
         Dim strMsg As String = ""
-        Dim defaultPrinterNm As String = ""
+        Dim zenkaiPrinterNm As String = ""
         Dim wanPrinter As Boolean = False
         Dim wanPrinterNm As String = ""
         Dim usePrinterNm As String = ""
@@ -462,9 +462,9 @@ Partial Public Class SalesDetailForm
             Me.Cursor = Cursors.WaitCursor
 
             '直近で使用したプリンタ取得
-            Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", defaultPrinterNm)
+            Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", zenkaiPrinterNm)
 
-            usePrinterNm = Com02_CheckWanPrinter(defaultPrinterNm, wanPrinterNm, wanPrinter)
+            usePrinterNm = Com02_CheckWanPrinter(zenkaiPrinterNm, wanPrinterNm, wanPrinter)
             ' If the remembered printer is unusable, the printer name returned in wanPrinterNm is
             ' used instead.
             If usePrinterNm = "" Then
