@@ -447,7 +447,7 @@ Partial Public Class SalesDetailForm
         Dim strMsg As String = ""
         Dim zenkaiPrinterNm As String = ""
         Dim wanPrinter As Boolean = False
-        Dim wanPrinterNm As String = ""
+        Dim defPrinterNm As String = ""
         Dim usePrinterNm As String = ""
 
         Try
@@ -464,11 +464,11 @@ Partial Public Class SalesDetailForm
             '直近で使用したプリンタ取得
             Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", zenkaiPrinterNm)
 
-            usePrinterNm = Com02_CheckWanPrinter(zenkaiPrinterNm, wanPrinterNm, wanPrinter)
-            ' If the remembered printer is unusable, the printer name returned in wanPrinterNm is
+            usePrinterNm = Com02_CheckWanPrinter(zenkaiPrinterNm, defPrinterNm, wanPrinter)
+            ' If the remembered printer is unusable, the printer name returned in defPrinterNm is
             ' used instead.
             If usePrinterNm = "" Then
-                usePrinterNm = wanPrinterNm
+                usePrinterNm = defPrinterNm
                 ' With preview checked, the report continues even with no printer, so it can still
                 ' be viewed on screen.
                 If chkPreview.Checked = False And usePrinterNm = "" Then
