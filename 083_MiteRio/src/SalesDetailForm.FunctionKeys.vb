@@ -446,7 +446,7 @@ Partial Public Class SalesDetailForm
     Protected Overrides Sub SubF10Syori()
         Dim strMsg As String = ""
         Dim zenkaiPrinterNm As String = ""
-        Dim wanPrinter As Boolean = False
+        Dim useDefault As Boolean = False
         Dim defPrinterNm As String = ""
         Dim usePrinterNm As String = ""
 
@@ -464,7 +464,7 @@ Partial Public Class SalesDetailForm
             '直近で使用したプリンタ取得
             Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", zenkaiPrinterNm)
 
-            usePrinterNm = Com02_CheckWanPrinter(zenkaiPrinterNm, defPrinterNm, wanPrinter)
+            usePrinterNm = Com02_CheckWanPrinter(zenkaiPrinterNm, defPrinterNm, useDefault)
             ' If the remembered printer is unusable, the printer name returned in defPrinterNm is
             ' used instead.
             If usePrinterNm = "" Then
