@@ -151,7 +151,7 @@ ExitProc:
         Dim PL_PrinterNm As String
         Dim PL_WanPrinterNm As String = ""
         Dim PL_WanPrinterFlg As Boolean = False
-        Dim PL_Paper As String = ""
+        Dim PL_DefPrinterNm As String = ""
 
         Dim PL_result As Integer
 
@@ -171,9 +171,9 @@ ExitProc:
             PL_PrinterNm = ""
             Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", PL_PrinterNm)
             'ワンについては、ペーパー設定はローカル一覧を参照する
-            PL_WanPrinterNm = Com02_CheckWanPrinter(PL_PrinterNm, PL_Paper, PL_WanPrinterFlg)
+            PL_WanPrinterNm = Com02_CheckWanPrinter(PL_PrinterNm, PL_DefPrinterNm, PL_WanPrinterFlg)
             If PL_WanPrinterNm = "" Then
-                PL_WanPrinterNm = PL_Paper
+                PL_WanPrinterNm = PL_DefPrinterNm
                 ' With preview on, printing continues even when no printer name was found. Only
                 ' direct printing is stopped.
                 If Me.chkPreview.Checked = False And PL_WanPrinterNm = "" Then
