@@ -542,18 +542,18 @@ Partial Public Class ProcessingDetailForm
 
             Dim prtName As String = ""
             Dim isDialogCancelled As Boolean = False
-            Dim msgWan As String = ""
+            Dim defPrtName As String = ""
             ''たまにデフォルトプリンタが取得できないらしいので、前回使ったプリンタ名をiniに保存する
             ''次回その名前のプリンタがあればセットするようにする
             Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", prtName)
 
             Dim prtInfo As String
             prtInfo = ""
-            prtInfo = Com02_CheckWanPrinter(prtName, msgWan, isDialogCancelled)
-            ' With no usable printer, msgWan becomes the printer info. Printing aborts only when
+            prtInfo = Com02_CheckWanPrinter(prtName, defPrtName, isDialogCancelled)
+            ' With no usable printer, defPrtName becomes the printer info. Printing aborts only when
             ' preview is off and that is also empty; preview continues with empty printer info.
             If prtInfo = "" Then
-                prtInfo = msgWan
+                prtInfo = defPrtName
                 If chkPreview.Checked = False And prtInfo = "" Then
                     Dim msg2 As String = "使えるプリンタがありませんでした。印刷を中止します" & vbCrLf & "プリンタを設定してください"
                     MessageBox.Show(msg2, "加工明細表", MessageBoxButtons.OK)
