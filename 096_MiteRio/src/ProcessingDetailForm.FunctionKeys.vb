@@ -541,7 +541,7 @@ Partial Public Class ProcessingDetailForm
             Me.Cursor = Cursors.WaitCursor
 
             Dim prtName As String = ""
-            Dim isDialogCancelled As Boolean = False
+            Dim useDefault As Boolean = False
             Dim defPrtName As String = ""
             ''たまにデフォルトプリンタが取得できないらしいので、前回使ったプリンタ名をiniに保存する
             ''次回その名前のプリンタがあればセットするようにする
@@ -549,7 +549,7 @@ Partial Public Class ProcessingDetailForm
 
             Dim prtInfo As String
             prtInfo = ""
-            prtInfo = Com02_CheckWanPrinter(prtName, defPrtName, isDialogCancelled)
+            prtInfo = Com02_CheckWanPrinter(prtName, defPrtName, useDefault)
             ' With no usable printer, defPrtName becomes the printer info. Printing aborts only when
             ' preview is off and that is also empty; preview continues with empty printer info.
             If prtInfo = "" Then
