@@ -15,7 +15,7 @@ Partial Public Class CostSummaryForm
         ' InitializeComponent() 呼び出しの後で初期化を追加します。
 
         Dim wMsg As String = ""
-        Dim wUserName As String
+        Dim wWanPrinter As String
         Dim wDefPrinter As String = ""
 
         Try
@@ -167,7 +167,7 @@ Partial Public Class CostSummaryForm
                 wZenkaiPrinter = Trim(wDefPrinter)
             End If
 
-            wUserName = Com02_CheckWanPrinter(wZenkaiPrinter, "", False)
+            wWanPrinter = Com02_CheckWanPrinter(wZenkaiPrinter, "", False)
             Dim wArrPrinter() As String = FK04_GetPrinter(wDefaultPrinter)
             Dim wLoop As Integer
             For wLoop = 0 To wArrPrinter.Length - 1
@@ -176,11 +176,11 @@ Partial Public Class CostSummaryForm
             Next
             ' A remembered printer that Com02_CheckWanPrinter resolves takes precedence; only an
             ' empty result falls back to the Windows default printer.
-            If wUserName <> "" Then
+            If wWanPrinter <> "" Then
                 '-------------------------------------------------
                 'UserIDWKで再表示キー(前回で選択した出力先)
                 '-------------------------------------------------
-                Call FK04_GetComboSelectIndex(cboPrinter, wUserName, True, 0, 1)
+                Call FK04_GetComboSelectIndex(cboPrinter, wWanPrinter, True, 0, 1)
             Else
                 'Windows既定のプリンタ名でITEMLIST検索
                 Call FK04_GetComboSelectIndex(cboPrinter, wDefaultPrinter, True, 0, 1)
