@@ -16,7 +16,7 @@ Partial Public Class CostSummaryForm
 
         Dim wMsg As String = ""
         Dim wWanPrinter As String
-        Dim wDefPrinter As String = ""
+        Dim wIniPrinter As String = ""
 
         Try
 
@@ -163,8 +163,8 @@ Partial Public Class CostSummaryForm
             ' The remembered printer is read from the section named after this form with "002"
             ' replaced by "001"; the save in btnOk_Click uses the same section and key, so both
             ' must change together. A failed read or a blank value leaves no remembered printer.
-            If Com05_IniGet(gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", wDefPrinter) = 0 And wDefPrinter <> "" Then
-                wZenkaiPrinter = Trim(wDefPrinter)
+            If Com05_IniGet(gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", wIniPrinter) = 0 And wIniPrinter <> "" Then
+                wZenkaiPrinter = Trim(wIniPrinter)
             End If
 
             wWanPrinter = Com02_CheckWanPrinter(wZenkaiPrinter, "", False)
