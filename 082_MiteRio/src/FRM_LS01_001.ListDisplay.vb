@@ -362,13 +362,13 @@ Partial Public Class FRM_LS01_001
     ''' <param name="PI_TopRow">開始行</param>
     ''' <param name="PI_LeftCol">開始列</param>
     ''' <param name="PI_RowCount">行数</param>
-    ''' <param name="PI_ColCoount">列数</param>
+    ''' <param name="PI_ColCount">列数</param>
     ''' <param name="PI_LineTop">上罫線フラグ</param>
     ''' <param name="PI_LineLeft">左罫線フラグ</param>
     ''' <param name="PI_LineRight">右罫線フラグ</param>
     ''' <param name="PI_LineBottom">下罫線フラグ</param>
     ''' <returns>0:正常 -1:エラー</returns>
-    Private Function SpdWriteKeisen(ByVal PI_Kei As Boolean, ByVal PI_TopRow As Integer, ByVal PI_LeftCol As Integer, ByVal PI_RowCount As Integer, ByVal PI_ColCoount As Integer, _
+    Private Function SpdWriteKeisen(ByVal PI_Kei As Boolean, ByVal PI_TopRow As Integer, ByVal PI_LeftCol As Integer, ByVal PI_RowCount As Integer, ByVal PI_ColCount As Integer, _
                                     ByVal PI_LineTop As Boolean, ByVal PI_LineLeft As Boolean, ByVal PI_LineRight As Boolean, ByVal PI_LineBottom As Boolean) As Integer
 
         Dim StrErr As String = ""
@@ -387,7 +387,7 @@ Partial Public Class FRM_LS01_001
             Dim Rng As FarPoint.Win.Spread.Model.CellRange
             ' CellRange takes a start row and column plus counts, not end positions. For example,
             ' (10, 0, 2, 15) covers rows 10 and 11 across 15 columns.
-            Rng = New FarPoint.Win.Spread.Model.CellRange(PI_TopRow, PI_LeftCol, PI_RowCount, PI_ColCoount)
+            Rng = New FarPoint.Win.Spread.Model.CellRange(PI_TopRow, PI_LeftCol, PI_RowCount, PI_ColCount)
 
             '罫線 外側
             If PI_LineTop Then TopSide = New FarPoint.Win.ComplexBorderSide(FarPoint.Win.ComplexBorderSideStyle.DoubleLine)

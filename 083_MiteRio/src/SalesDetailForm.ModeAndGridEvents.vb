@@ -20,7 +20,7 @@ Partial Public Class SalesDetailForm
     '　引数：PI_TopRow          I     セル範囲の左上の行
     '      ：PI_LeftCol         I     セル範囲の左上の列
     '      ：PI_RowCount        I     セル範囲の行数
-    '      ：PI_ColCoount       I     セル範囲の列数
+    '      ：PI_ColCount        I     セル範囲の列数
     '      ：PI_LineTop         I     上罫線（true-あり, false-なし）
     '      ：PI_LineLeft        I     左罫線（true-あり, false-なし）
     '      ：PI_LineRight       I     右罫線（true-あり, false-なし）
@@ -29,7 +29,7 @@ Partial Public Class SalesDetailForm
     '      ：!=0       : エラー
     '----------------------------------------------------
     Private Function SpdWriteKeisen(ByVal PI_Kei As Boolean, ByVal PI_TopRow As Integer, ByVal PI_LeftCol As Integer, _
-      ByVal PI_RowCount As Integer, ByVal PI_ColCoount As Integer, _
+      ByVal PI_RowCount As Integer, ByVal PI_ColCount As Integer, _
       ByVal PI_LineTop As Boolean, ByVal PI_LineLeft As Boolean, _
       ByVal PI_LineRight As Boolean, ByVal PI_LineBottom As Boolean) As Integer
 
@@ -48,7 +48,7 @@ Partial Public Class SalesDetailForm
             Dim sheet As FarPoint.Win.Spread.SheetView = Me.spdMain.ActiveSheet
 
             '//範囲
-            Dim cr As CellRange = New CellRange(PI_TopRow, PI_LeftCol, PI_RowCount, PI_ColCoount)
+            Dim cr As CellRange = New CellRange(PI_TopRow, PI_LeftCol, PI_RowCount, PI_ColCount)
 
             '//外側罫線を設定する
             If PI_LineTop = True Then

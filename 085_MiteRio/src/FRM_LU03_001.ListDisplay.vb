@@ -390,7 +390,7 @@ Partial Public Class FRM_LU03_001
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks>罫線を描いた所は必ず背景色を消す　グレーの上に罫線がのってしまう（OutLineは外枠のみ）</remarks>
-    Private Function SpdWriteKeisen(ByVal PI_Kei As Boolean, ByVal PI_TopRow As Integer, ByVal PI_LeftCol As Integer, ByVal PI_RowCount As Integer, ByVal PI_ColCoount As Integer, ByVal PI_LineTop As Boolean, ByVal PI_LineLeft As Boolean, ByVal PI_LineRight As Boolean, ByVal PI_LineBottom As Boolean) As Integer
+    Private Function SpdWriteKeisen(ByVal PI_Kei As Boolean, ByVal PI_TopRow As Integer, ByVal PI_LeftCol As Integer, ByVal PI_RowCount As Integer, ByVal PI_ColCount As Integer, ByVal PI_LineTop As Boolean, ByVal PI_LineLeft As Boolean, ByVal PI_LineRight As Boolean, ByVal PI_LineBottom As Boolean) As Integer
         Dim PO_ErrMsg As String = ""
         ' 戻り値"不正終了"で初期化
         SpdWriteKeisen = -255
@@ -402,7 +402,7 @@ Partial Public Class FRM_LU03_001
             Dim CborderBottom As FarPoint.Win.ComplexBorderSide = Nothing
 
             Dim sht As SheetView = spdMain.ActiveSheet
-            Dim rng As New CellRange(PI_TopRow, PI_LeftCol, PI_RowCount, PI_ColCoount)
+            Dim rng As New CellRange(PI_TopRow, PI_LeftCol, PI_RowCount, PI_ColCount)
 
             If PI_LineTop Then
                 CborderTop = New ComplexBorderSide(ComplexBorderSideStyle.DoubleLine)

@@ -273,7 +273,7 @@ Partial Public Class FRM_LZ01_001
                                     ByVal PI_TopRow As Integer, _
                                     ByVal PI_LeftCol As Integer, _
                                     ByVal PI_RowCount As Integer, _
-                                    ByVal PI_ColCoount As Integer, _
+                                    ByVal PI_ColCount As Integer, _
                                     ByVal PI_LineTop As Boolean, _
                                     ByVal PI_LineLeft As Boolean, _
                                     ByVal PI_LineRight As Boolean, _
@@ -293,7 +293,7 @@ Partial Public Class FRM_LZ01_001
             Dim shtTarget As SheetView = spdMain.ActiveSheet
 
             ' CellRange takes a starting cell plus row and column counts, not end positions.
-            Dim crgMeisai As New CellRange(PI_TopRow, PI_LeftCol, PI_RowCount, PI_ColCoount)
+            Dim crgMeisai As New CellRange(PI_TopRow, PI_LeftCol, PI_RowCount, PI_ColCount)
 
             If PI_LineTop = True Then
                 cbsTop = New ComplexBorderSide(ComplexBorderSideStyle.DoubleLine)

@@ -140,7 +140,7 @@ Partial Public Class ProductionDetailForm
     '----------------------------------------------------------------------------------
     Private Function SpdWriteKeisen(ByVal PI_Kei As Boolean,
                             ByVal PI_TopRow As Integer, ByVal PI_LeftCol As Integer,
-                            ByVal PI_RowCount As Integer, ByVal PI_ColCoount As Integer,
+                            ByVal PI_RowCount As Integer, ByVal PI_ColCount As Integer,
                             ByVal PI_LineTop As Boolean, ByVal PI_LineLeft As Boolean, ByVal PI_LineRight As Boolean, ByVal PI_LineBottom As Boolean) As Integer
 
 
@@ -160,7 +160,7 @@ Partial Public Class ProductionDetailForm
             Dim sv As SheetView = spdMain.ActiveSheet
             ' CellRange takes a start cell plus counts, not end indexes. For example, (2, 1, 3, 4)
             ' covers rows 2–4 and columns 1–4.
-            Dim crTarget As New CellRange(PI_TopRow, PI_LeftCol, PI_RowCount, PI_ColCoount)
+            Dim crTarget As New CellRange(PI_TopRow, PI_LeftCol, PI_RowCount, PI_ColCount)
 
             If PI_LineTop Then
                 cmpTop = New ComplexBorderSide(ComplexBorderSideStyle.ThinLine)

@@ -431,7 +431,7 @@ ExitFunction:
     '引数　：PI_TopRow（IN)開始行
     '　　　：PI_LeftCol（IN)開始列
     '　　　：PI_RowCount（IN)設定行数
-    '　　　：PI_ColCoount（IN)設定列数
+    '　　　：PI_ColCount（IN)設定列数
     '　　　：PI_LineTop（IN)上罫線
     '　　　：PI_LineLeft（IN)左罫線
     '　　　：PI_LineRight（IN)右罫線
@@ -440,7 +440,7 @@ ExitFunction:
     '　　　：0以外 ： エラー（エラーメッセージ表示済み）
     '**********************************************************************************
     Private Function SpdWriteKeisen(ByVal PI_Kei As Boolean, ByVal PI_TopRow As Integer, ByVal PI_LeftCol As Integer, ByVal PI_RowCount As Integer _
-                      , ByVal PI_ColCoount As Integer, ByVal PI_LineTop As Boolean, ByVal PI_LineLeft As Boolean _
+                      , ByVal PI_ColCount As Integer, ByVal PI_LineTop As Boolean, ByVal PI_LineLeft As Boolean _
                       , ByVal PI_LineRight As Boolean, ByVal PI_LineBottom As Boolean) As Integer
 
         Dim strMsg As String = ""
@@ -473,7 +473,7 @@ ExitFunction:
             Dim sv As SheetView = spdMain.ActiveSheet
 
             ' Takes a row count and a column count, not end indices.
-            Dim span As CellRange = New CellRange(PI_TopRow, PI_LeftCol, PI_RowCount, PI_ColCoount)
+            Dim span As CellRange = New CellRange(PI_TopRow, PI_LeftCol, PI_RowCount, PI_ColCount)
             ' ComplexBorder takes sides in left, top, right, bottom order, hence l, u, r, d. A
             ' side left as Nothing draws no line.
             sv.SetOutlineBorder(span, New ComplexBorder(l, u, r, d))
