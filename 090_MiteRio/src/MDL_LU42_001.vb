@@ -79,10 +79,10 @@ Partial Module MDL_LU42_001
 
                 'PI_JokenNo採番
                 Dim PgId As String = "LU42"
-                Dim KaiGett As String = ""
+                Dim TanCd As String = ""
                 Dim Key As String = "JokenMaxNo"
                 Dim Val As String = PI_JokenNo.ToString
-                If FK01_WriteUnyoInfo(PgId, KaiGett, Key, Val, PO_ErrMsg, True, True, "", "", "", "") < 0 Then
+                If FK01_WriteUnyoInfo(PgId, TanCd, Key, Val, PO_ErrMsg, True, True, "", "", "", "") < 0 Then
                     GoTo EXIT_FUNC
                 End If
 
