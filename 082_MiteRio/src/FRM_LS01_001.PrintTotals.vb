@@ -234,15 +234,15 @@ Partial Public Class FRM_LS01_001
         PrintRowGoukei = -255
         Try
             With XlsxReport1
-                Dim cnpg As Boolean
+                Dim blnKaiPage As Boolean
                 ' The page break check runs before row is read, so row is 0 on the first line of a
                 ' new page.
-                cnpg = KaiPageGoukei()
+                blnKaiPage = KaiPageGoukei()
                 row = m_xlsOutRowCount
 
                 ' After a page break the key codes are printed again, so a page never starts with
                 ' blank group columns.
-                If cnpg Or PI_PrintKey1 Then
+                If blnKaiPage Or PI_PrintKey1 Then
                     .Cell("**並べ替え１コード", 0, row).Value = CStr(PI_row("KEY1_CD"))
                     .Cell("**並べ替え１名称", 0, row).Value = CStr(PI_row("KEY1_NM"))
                 Else
@@ -251,7 +251,7 @@ Partial Public Class FRM_LS01_001
                         .Cell("**並べ替え１名称", 0, row).Value = CStr(PI_row("KEY1_NM"))
                     End If
                 End If
-                If cnpg Or PI_PrintKey2 Then
+                If blnKaiPage Or PI_PrintKey2 Then
                     .Cell("**並べ替え２コード", 0, row).Value = CStr(PI_row("KEY2_CD"))
                     .Cell("**並べ替え２名称", 0, row).Value = CStr(PI_row("KEY2_NM"))
                 Else
