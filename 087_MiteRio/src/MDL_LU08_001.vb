@@ -149,19 +149,19 @@ Module MDL_LU08_001
                 SSQL.Append(" TANID = '" & gstrTanmatu & "' AND KAISYA_CD = '" & gstrKaiCd & "'")
                 SSQL.Append(" ORDER BY KEY_CD")
 
-                Dim dcCD As New DataSet
-                If gcnnMain.ExecuteAdapter(SSQL.ToString, dcCD, "") < 0 Then
+                Dim dsCD As New DataSet
+                If gcnnMain.ExecuteAdapter(SSQL.ToString, dsCD, "") < 0 Then
                     PO_ErrMsg = "売上入金日計表データの改ページキー読み込みに失敗しました"
                     Exit Try
                 End If
                 ' No page keys means nothing to print. 0 is returned with PO_ds left untouched, so
                 ' callers must check for data, not just the return code.
-                If dcCD.Tables(0).Rows.Count = 0 Then
+                If dsCD.Tables(0).Rows.Count = 0 Then
                     '印字対象データ無し
                     Return 0
                 End If
 
-                With dcCD.Tables(0)
+                With dsCD.Tables(0)
                     Dim wCD As String
                     Dim wNM As String
                     For di1 As Integer = 0 To .Rows.Count - 1
@@ -175,7 +175,7 @@ Module MDL_LU08_001
                         End If
                     Next
                 End With
-                dcCD.Dispose()
+                dsCD.Dispose()
 
                 '--------------------------------------------------------------------------------
                 '３．印刷データを編集
