@@ -152,7 +152,7 @@ Partial Public Class FRM_LU54_001
         End Try
     End Sub
     Private Sub spdMain_CellDoubleClick(ByVal sender As Object, ByVal e As CellClickEventArgs) Handles spdMain.CellDoubleClick
-        Dim VH As IntPtr
+        Dim nPgHnd As IntPtr
 
         'エラーメッセージ
         Dim MSG As String = ""
@@ -331,7 +331,7 @@ Partial Public Class FRM_LU54_001
             cSEQ = gstrKaiCd + " " + gstrInpMan + " " + gstrTanmatu + " " + gstrTanmatuName + " " + "0 即時修正 " + CStr(intDenNo)
 
             '指定されたアプリが起動済みかチェック
-            iRtn = FK01_FncCheckHyojiPG(strPgId, VH, MSG)
+            iRtn = FK01_FncCheckHyojiPG(strPgId, nPgHnd, MSG)
             ' A negative result is an error. Its text is already in MSG and is shown by Finally.
             If iRtn < 0 Then
                 Exit Sub
