@@ -44,7 +44,7 @@ Partial Public Class FRM_LS01_001
 		Dim strDenNum As String
 		Dim nRet As Integer
 
-		Dim HtuHdnp_PGid As IntPtr
+		Dim nPgHnd As IntPtr
 		Dim strErrMsg As String = ""
 
 		Try
@@ -77,7 +77,7 @@ Partial Public Class FRM_LS01_001
 			'-----------------------------------------------------
 			'既にアクティブなPGIDか？
 			'-----------------------------------------------------
-			nRet = FK01_FncCheckHyojiPG(C_HTUINP_PGID, HtuHdnp_PGid, strErrMsg)
+			nRet = FK01_FncCheckHyojiPG(C_HTUINP_PGID, nPgHnd, strErrMsg)
 			If nRet < 0 Then
 				Exit Sub
 			End If
