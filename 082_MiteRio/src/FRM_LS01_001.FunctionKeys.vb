@@ -93,9 +93,9 @@ Partial Public Class FRM_LS01_001
 				'-----------------------------------------------------
 				'メニューテーブルに登録
 				'-----------------------------------------------------
-				Dim VC_MsgKidou As String = ""
+				Dim VC_KinsiPgID As String = ""
 				Dim VC_PtnName As String = ""
-				nRet = FK01_FncEntry_PGID(C_HTUINP_PGID, VC_MsgKidou, VC_PtnName, strErrMsg, False)
+				nRet = FK01_FncEntry_PGID(C_HTUINP_PGID, VC_KinsiPgID, VC_PtnName, strErrMsg, False)
 
 				If nRet <> 0 Then
 					' A positive result means another terminal holds the program. The message is
