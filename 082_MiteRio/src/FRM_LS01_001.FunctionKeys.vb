@@ -94,14 +94,14 @@ Partial Public Class FRM_LS01_001
 				'メニューテーブルに登録
 				'-----------------------------------------------------
 				Dim VC_KinsiPgID As String = ""
-				Dim VC_PtnName As String = ""
-				nRet = FK01_FncEntry_PGID(C_HTUINP_PGID, VC_KinsiPgID, VC_PtnName, strErrMsg, False)
+				Dim VC_KinsiPgNm As String = ""
+				nRet = FK01_FncEntry_PGID(C_HTUINP_PGID, VC_KinsiPgID, VC_KinsiPgNm, strErrMsg, False)
 
 				If nRet <> 0 Then
 					' A positive result means another terminal holds the program. The message is
 					' shown in Finally.
 					If nRet > 0 Then
-						strErrMsg = "他の端末で 『" & VC_PtnName & "』 が起動されているため、" & vbCrLf _
+						strErrMsg = "他の端末で 『" & VC_KinsiPgNm & "』 が起動されているため、" & vbCrLf _
 							& "この端末で 『発注入力』 を起動することはできません。"
 					End If
 					Exit Sub
