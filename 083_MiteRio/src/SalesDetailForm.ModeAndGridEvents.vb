@@ -343,7 +343,7 @@ Partial Public Class SalesDetailForm
         Const THIS_PROC_NAME = "spdMain_CellDoubleClick"
 
         Dim strErrMsg As String
-        Dim lngHinmeiMST_PGID As IntPtr
+        Dim nPgHnd As IntPtr
         Dim strHinmeiMST_PGName As String = ""
         Dim nRet As Integer
         Dim strActiveGamen As String    '起動する画面に渡す引数
@@ -384,7 +384,7 @@ Partial Public Class SalesDetailForm
             ' A negative result means the check failed and its message is shown in Finally. A
             ' result of 15 means sales entry is already displayed, so nothing is launched. Any
             ' other result goes on to registration.
-            nRet = FK01_FncCheckHyojiPG(C_URIINP_PGID, lngHinmeiMST_PGID, strErrMsg)
+            nRet = FK01_FncCheckHyojiPG(C_URIINP_PGID, nPgHnd, strErrMsg)
             If nRet < 0 Then '既起動確認エラー
                 Exit Sub
             ElseIf nRet = 15 Then
