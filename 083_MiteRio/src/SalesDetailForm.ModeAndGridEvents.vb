@@ -344,7 +344,7 @@ Partial Public Class SalesDetailForm
 
         Dim strErrMsg As String
         Dim nPgHnd As IntPtr
-        Dim strHinmeiMST_PGName As String = ""
+        Dim strKinsiPgNm As String = ""
         Dim nRet As Integer
         Dim strActiveGamen As String    '起動する画面に渡す引数
 
@@ -392,12 +392,12 @@ Partial Public Class SalesDetailForm
                 Exit Sub
             Else '表示されていない場合、起動PG管理テーブルに登録する。
                 ' The program is registered before it is started. A positive result means another
-                ' terminal is running the program named in strHinmeiMST_PGName. A negative result
+                ' terminal is running the program named in strKinsiPgNm. A negative result
                 ' keeps the message returned by the call.
-                nRet = FK01_FncEntry_PGID(C_URIINP_PGID, "", strHinmeiMST_PGName, strErrMsg, False)
+                nRet = FK01_FncEntry_PGID(C_URIINP_PGID, "", strKinsiPgNm, strErrMsg, False)
                 If nRet <> 0 Then
                     If nRet > 0 Then
-                        strErrMsg = "他の端末で 『" & strHinmeiMST_PGName & "』 が起動されているため、" & vbCrLf & _
+                        strErrMsg = "他の端末で 『" & strKinsiPgNm & "』 が起動されているため、" & vbCrLf & _
                         "この端末で 『売上入力』 を起動することはできません。"
                     End If
                     Exit Sub
