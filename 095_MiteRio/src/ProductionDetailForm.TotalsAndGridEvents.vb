@@ -492,11 +492,11 @@ Partial Public Class ProductionDetailForm
                 Exit Sub
             End If
 
-            Dim strFileName As String = ""
+            Dim strKinsiPgID As String = ""
             Dim strErrMsg As String = ""
 
             'プログラム起動登録
-            ii = FK01.FK01_FncEntry_PGID(C_URIINP_PGID, strFileName, strErrMsg, strMsg, False)
+            ii = FK01.FK01_FncEntry_PGID(C_URIINP_PGID, strKinsiPgID, strErrMsg, strMsg, False)
             ' A positive result means another terminal holds the program. A negative result keeps
             ' the message the call wrote into strMsg.
             If ii <> 0 Then
