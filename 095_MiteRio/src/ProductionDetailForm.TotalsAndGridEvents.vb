@@ -493,15 +493,15 @@ Partial Public Class ProductionDetailForm
             End If
 
             Dim strKinsiPgID As String = ""
-            Dim strErrMsg As String = ""
+            Dim strKinsiPgNm As String = ""
 
             'プログラム起動登録
-            ii = FK01.FK01_FncEntry_PGID(C_URIINP_PGID, strKinsiPgID, strErrMsg, strMsg, False)
+            ii = FK01.FK01_FncEntry_PGID(C_URIINP_PGID, strKinsiPgID, strKinsiPgNm, strMsg, False)
             ' A positive result means another terminal holds the program. A negative result keeps
             ' the message the call wrote into strMsg.
             If ii <> 0 Then
                 If ii > 0 Then
-                    strMsg = "他の端末で 『" & strErrMsg & "』 が起動されているため、" & vbCrLf _
+                    strMsg = "他の端末で 『" & strKinsiPgNm & "』 が起動されているため、" & vbCrLf _
                            & "この端末で 『生産入力』 を起動することはできません。"
                 End If
                 Exit Sub
