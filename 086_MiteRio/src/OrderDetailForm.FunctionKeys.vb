@@ -126,11 +126,11 @@ Partial Public Class OrderDetailForm
                 Exit Sub
             End If
 
-            Dim strPC_Name As String = ""
+            Dim strKinsiPgID As String = ""
             Dim strTermName As String = ""
 
             '起動する画面を排他制御し、起動している旨 登録する
-            iRtn = FK01.FK01_FncEntry_PGID(C_JYUINP_PGID, strPC_Name, strTermName, strErrMsg, False)
+            iRtn = FK01.FK01_FncEntry_PGID(C_JYUINP_PGID, strKinsiPgID, strTermName, strErrMsg, False)
             If iRtn <> 0 Then
                 If iRtn > 0 Then
                     '他の端末で起動された
