@@ -127,14 +127,14 @@ Partial Public Class OrderDetailForm
             End If
 
             Dim strKinsiPgID As String = ""
-            Dim strTermName As String = ""
+            Dim strKinsiPgNm As String = ""
 
             '起動する画面を排他制御し、起動している旨 登録する
-            iRtn = FK01.FK01_FncEntry_PGID(C_JYUINP_PGID, strKinsiPgID, strTermName, strErrMsg, False)
+            iRtn = FK01.FK01_FncEntry_PGID(C_JYUINP_PGID, strKinsiPgID, strKinsiPgNm, strErrMsg, False)
             If iRtn <> 0 Then
                 If iRtn > 0 Then
                     '他の端末で起動された
-                    strErrMsg = "他の端末で 『" & strTermName & "』 が起動されているため、" & vbCrLf & _
+                    strErrMsg = "他の端末で 『" & strKinsiPgNm & "』 が起動されているため、" & vbCrLf & _
                                 "この端末で 『見積受注入力』 を起動することはできません。"
                 End If
                 Exit Sub
