@@ -157,7 +157,7 @@ Partial Public Class FRM_LU54_001
         'エラーメッセージ
         Dim MSG As String = ""
         Dim iRtn As Integer
-        Dim cMEISYO As String
+        Dim cKinsiPgID As String
         Dim cSEQ As String
         Dim cBuf As String
         Dim strPgName As String = ""
@@ -345,12 +345,12 @@ Partial Public Class FRM_LU54_001
 
             '同じＰＧＩＤで起動していないか？
             '自身でエントリしたものは自動的にクリアする
-            cMEISYO = ""
+            cKinsiPgID = ""
             cBuf = ""
             ' Register this PGID. A positive result means another terminal holds it, and cBuf then
             ' carries the name shown in the message. A negative result leaves the error text in
             ' MSG.
-            iRtn = FK01_FncEntry_PGID(strPgId, cMEISYO, cBuf, MSG, False)
+            iRtn = FK01_FncEntry_PGID(strPgId, cKinsiPgID, cBuf, MSG, False)
             If iRtn <> 0 Then
                 If iRtn > 0 Then MSG = "他の端末で 『" + cBuf + "』 が起動されているため、" + vbCrLf +
                                             "この端末で 『" + strPgName + "』 を起動することはできません。"
