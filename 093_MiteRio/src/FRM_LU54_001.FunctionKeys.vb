@@ -159,7 +159,7 @@ Partial Public Class FRM_LU54_001
         Dim iRtn As Integer
         Dim cKinsiPgID As String
         Dim cSEQ As String
-        Dim cBuf As String
+        Dim cKinsiPgNm As String
         Dim strPgName As String = ""
         Dim strPgId As String = ""
         Dim strExeFileName As String = ""
@@ -346,13 +346,13 @@ Partial Public Class FRM_LU54_001
             '同じＰＧＩＤで起動していないか？
             '自身でエントリしたものは自動的にクリアする
             cKinsiPgID = ""
-            cBuf = ""
-            ' Register this PGID. A positive result means another terminal holds it, and cBuf then
+            cKinsiPgNm = ""
+            ' Register this PGID. A positive result means another terminal holds it, and cKinsiPgNm then
             ' carries the name shown in the message. A negative result leaves the error text in
             ' MSG.
-            iRtn = FK01_FncEntry_PGID(strPgId, cKinsiPgID, cBuf, MSG, False)
+            iRtn = FK01_FncEntry_PGID(strPgId, cKinsiPgID, cKinsiPgNm, MSG, False)
             If iRtn <> 0 Then
-                If iRtn > 0 Then MSG = "他の端末で 『" + cBuf + "』 が起動されているため、" + vbCrLf +
+                If iRtn > 0 Then MSG = "他の端末で 『" + cKinsiPgNm + "』 が起動されているため、" + vbCrLf +
                                             "この端末で 『" + strPgName + "』 を起動することはできません。"
                 Exit Sub
             End If
