@@ -517,7 +517,7 @@ Partial Public Class FRM_LZ01_001
 
 
     Private Sub spdMain_CellDoubleClick(sender As Object, e As CellClickEventArgs) Handles spdMain.CellDoubleClick
-        Dim bRet As Integer
+        Dim intRet As Integer
         Dim MainFormHandle As IntPtr
 
         Dim strMsg As String = ""
@@ -563,12 +563,12 @@ Partial Public Class FRM_LZ01_001
             strParam &= bangou
 
             'すでに起動されているかの検索
-            bRet = FK01_FncCheckHyojiPG(C_NSKINP_PGID, MainFormHandle, strMsg)
+            intRet = FK01_FncCheckHyojiPG(C_NSKINP_PGID, MainFormHandle, strMsg)
 
-            If bRet < 0 Then
+            If intRet < 0 Then
                 Exit Sub
             End If
-            If bRet = 15 Then
+            If intRet = 15 Then
                 MessageBox.Show("入出庫入力画面は表示中です。先に入出庫入力画面を閉じてください", "入出庫明細表", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Exit Sub
             End If
@@ -580,9 +580,9 @@ Partial Public Class FRM_LZ01_001
             ' This registers the program as running before it is started. A positive result means
             ' another terminal holds it, and the called function's message is replaced. A negative
             ' result keeps that function's message.
-            bRet = FK01_FncEntry_PGID(C_NSKINP_PGID, sPgId, sPgName, strMsg, False)
-            If bRet <> 0 Then
-                If bRet > 0 Then
+            intRet = FK01_FncEntry_PGID(C_NSKINP_PGID, sPgId, sPgName, strMsg, False)
+            If intRet <> 0 Then
+                If intRet > 0 Then
                     strMsg = "他の端末で 『" & sPgName & "』 が起動されているため、" & vbCrLf & _
                              "この端末で 『入出庫入力』 を起動することはできません。"
                 End If
@@ -606,9 +606,9 @@ Partial Public Class FRM_LZ01_001
                 'ウェイトコール
                 System.Threading.Thread.Sleep(100)
 
-                bRet = ReadPgHandle(C_NSKINP_PGID, strMsg)
+                intRet = ReadPgHandle(C_NSKINP_PGID, strMsg)
 
-                Select Case bRet
+                Select Case intRet
 
                     Case 0
                         Exit Do
