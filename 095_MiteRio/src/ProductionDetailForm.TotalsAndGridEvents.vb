@@ -448,7 +448,7 @@ Partial Public Class ProductionDetailForm
         Dim strMsg As String = ""
 
         Dim strCmd As String
-        Dim ii As Integer
+        Dim intRet As Integer
 
         Try
 
@@ -479,15 +479,15 @@ Partial Public Class ProductionDetailForm
                    & " " & strKanriNo
 
             ' プログラム起動許可判定
-            ii = FK01.FK01_FncCheckHyojiPG(C_URIINP_PGID, hwd, strMsg)
+            intRet = FK01.FK01_FncCheckHyojiPG(C_URIINP_PGID, hwd, strMsg)
             ' A negative result exits here. Any text the call placed in strMsg is shown by
             ' Finally.
-            If ii < 0 Then
+            If intRet < 0 Then
                 Exit Sub
             End If
             ' A result of 15 means the entry screen is already displayed on this terminal, so it
             ' is not opened a second time.
-            If ii = 15 Then
+            If intRet = 15 Then
                 MessageBox.Show("生産入力画面は表示中です。先に生産入力画面を閉じてください", "生産明細表", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Exit Sub
             End If
@@ -496,11 +496,11 @@ Partial Public Class ProductionDetailForm
             Dim strKinsiPgNm As String = ""
 
             'プログラム起動登録
-            ii = FK01.FK01_FncEntry_PGID(C_URIINP_PGID, strKinsiPgID, strKinsiPgNm, strMsg, False)
+            intRet = FK01.FK01_FncEntry_PGID(C_URIINP_PGID, strKinsiPgID, strKinsiPgNm, strMsg, False)
             ' A positive result means another terminal holds the program. A negative result keeps
             ' the message the call wrote into strMsg.
-            If ii <> 0 Then
-                If ii > 0 Then
+            If intRet <> 0 Then
+                If intRet > 0 Then
                     strMsg = "他の端末で 『" & strKinsiPgNm & "』 が起動されているため、" & vbCrLf _
                            & "この端末で 『生産入力』 を起動することはできません。"
                 End If
@@ -528,10 +528,10 @@ Partial Public Class ProductionDetailForm
 
                     System.Threading.Thread.Sleep(100)
 
-                    ii = ReadPgHandle(C_URIINP_PGID, strMsg)
-                    If ii = 0 Then        '起動済み
+                    intRet = ReadPgHandle(C_URIINP_PGID, strMsg)
+                    If intRet = 0 Then        '起動済み
                         Exit Do
-                    ElseIf ii = 15 Then        '未起動       
+                    ElseIf intRet = 15 Then        '未起動       
                         intCnt = intCnt + 1
                         ' The count passes 50 on the 51st miss, so the wait ends after about 51 ×
                         ' 100 ms ≈ 5.1 seconds without an error message.
