@@ -105,7 +105,7 @@ Partial Public Class SalesPerformanceForm
                     'タイトル
                     xls.Cell("**タイトル", 0, 0).Value = "得 意 先 別 売 上 実 績 表"
                     xls.Cell("**名称", 0, 0).Value = "得 意 先 名"
-                ElseIf m_Joken.ReportFormat = 0 Then
+                ElseIf m_Joken.ReportFormat = ReportState.TyohyoKind.SequentialSummary Then
                     'タイトル
                     xls.Cell("**タイトル", 0, 0).Value = "請 求 先 別 売 上 実 績 表"
                     xls.Cell("**名称", 0, 0).Value = "請 求 先 名"
