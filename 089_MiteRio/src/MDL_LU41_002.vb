@@ -10,7 +10,7 @@ Module MDL_LU41_002
     Public Function GetData_Juni(ByRef PO_ds As DataSet, ByRef PO_ErrMsg As String) As Integer
         ' Stays -255 unless every step succeeds; failures and cancel leave it at -255 and set
         ' PO_ErrMsg.
-        Dim L_int As Integer = -255
+        Dim L_Rtn As Integer = -255
 
         Dim L_TotalZen As Decimal = Nothing
         Try
@@ -59,7 +59,7 @@ Module MDL_LU41_002
                 End If
             End If
 
-            L_int = 0
+            L_Rtn = 0
         Catch ex As Exception
             ' A StackTrace made here starts at this method, so frame 0 names GetData_Juni, not the
             ' method that threw.
@@ -68,7 +68,7 @@ Module MDL_LU41_002
                                 objST.GetFrame(0).GetMethod().ReflectedType.ToString & ControlChars.CrLf & _
                                 objST.GetFrame(0).GetMethod().Name
         End Try
-        Return L_int
+        Return L_Rtn
     End Function
     ''' <summary>
     ''' その他、順位、成績比、累計比等を追加する
@@ -80,7 +80,7 @@ Module MDL_LU41_002
     ''' <remarks></remarks>
     Private Function SetOtherValue(ByRef PO_dt As DataTable, ByVal PI_TotalZen As Decimal, ByRef PO_ErrMsg As String) As Integer
 
-        Dim L_int As Integer = -255
+        Dim L_Rtn As Integer = -255
         Dim L_TotalKoumoku As Decimal = Nothing
         Dim L_TotalHojo As Decimal = Nothing
         Dim L_intSonoTa As Integer = Nothing
@@ -199,7 +199,7 @@ Module MDL_LU41_002
                                             PI_TotalZen, L_TotalHojo)
 
 
-            L_int = 0
+            L_Rtn = 0
         Catch ex As Exception
             Dim objST As New StackTrace()
             PO_ErrMsg = ex.Message & ControlChars.CrLf & ControlChars.CrLf & _
@@ -212,7 +212,7 @@ Module MDL_LU41_002
                 MessageBox.Show(PO_ErrMsg, "売上分析表", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
-        Return L_int
+        Return L_Rtn
     End Function
     ''' <summary>
     ''' SQL文字列リテラル用に単一引用符をエスケープする
