@@ -7,7 +7,7 @@ Partial Module CellDefinitions
                           ByRef PO_ErrMsg As String) As Integer
 
         Dim ui_wk_Ret As Integer
-        Dim I_Max As Integer
+        Dim ui_JokenNo As Integer
         Dim ds As DataSet = Nothing
         Dim ui_wk_Index As Integer
         Dim dtb As DataTable
@@ -26,7 +26,7 @@ Partial Module CellDefinitions
             'パラメータ条件の読込み
 
             '   条件NO取得
-            ui_wk_Ret = FK12_Joken.GetJokenNo(PI_JokenNm, I_Max, PO_ErrMsg)
+            ui_wk_Ret = FK12_Joken.GetJokenNo(PI_JokenNm, ui_JokenNo, PO_ErrMsg)
             ' On a negative result, PO_ErrMsg is left as GetJokenNo set it, and PO_Joken is not
             ' touched.
             If ui_wk_Ret < 0 Then Exit Try
@@ -36,8 +36,8 @@ Partial Module CellDefinitions
                 Exit Try
             End If
 
-            ui_JokenId = I_Max
-            ' Every settings key is this prefix plus the field name. For example, when I_Max is 3,
+            ui_JokenId = ui_JokenNo
+            ' Every settings key is this prefix plus the field name. For example, when ui_JokenNo is 3,
             ' the line count is read from the row "Joken3_LineCount".
             wkPrefix = "Joken" & ui_JokenId & "_"
 
