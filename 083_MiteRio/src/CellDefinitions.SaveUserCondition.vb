@@ -34,15 +34,15 @@ Partial Module CellDefinitions
 
         Try
             '条件Noの取得
-            Dim intJokenNo As Integer
+            Dim intRet As Integer
             ' The returned value is only tested for a negative result, which ends with the message
             ' left in PO_ErrMsg, and for 15, which switches to GetNewJokenNo.
-            intJokenNo = FK12_Joken.GetJokenNo(PI_JokenNm, jokenNo, PO_ErrMsg)
-            If intJokenNo < 0 Then
+            intRet = FK12_Joken.GetJokenNo(PI_JokenNm, jokenNo, PO_ErrMsg)
+            If intRet < 0 Then
                 Exit Try
-            ElseIf intJokenNo = 15 Then
-                intJokenNo = FK12_Joken.GetNewJokenNo(jokenNo, PO_ErrMsg)
-                If intJokenNo < 0 Then
+            ElseIf intRet = 15 Then
+                intRet = FK12_Joken.GetNewJokenNo(jokenNo, PO_ErrMsg)
+                If intRet < 0 Then
                     Exit Try
                 End If
             End If
