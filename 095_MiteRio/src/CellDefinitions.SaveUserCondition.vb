@@ -36,18 +36,18 @@ Partial Module CellDefinitions
             '------------------------------------------------------------
             '   運用設定マスタの作成
             '------------------------------------------------------------
-            Dim intJokenNoTmp As Integer
+            Dim intRet As Integer
             ' GetJokenNo and GetNewJokenNo receive intJokenNo, and strKey is built from it
             ' afterwards. So the number left in intJokenNo decides which key set is written. For
             ' intJokenNo = 3 every key starts with "Joken3_", for example "Joken3_KenSyukeiGokei"
             ' becomes "Joken3_SyukeiGokei". A negative return from either call ends the method
             ' with -255, and PO_ErrMsg is as those calls left it.
-            intJokenNoTmp = FK12_Joken.GetJokenNo(PI_JokenNm, intJokenNo, PO_ErrMsg)
-            If intJokenNoTmp < 0 Then
+            intRet = FK12_Joken.GetJokenNo(PI_JokenNm, intJokenNo, PO_ErrMsg)
+            If intRet < 0 Then
                 Exit Try
-            ElseIf intJokenNoTmp = 15 Then
-                intJokenNoTmp = FK12_Joken.GetNewJokenNo(intJokenNo, PO_ErrMsg)
-                If intJokenNoTmp < 0 Then
+            ElseIf intRet = 15 Then
+                intRet = FK12_Joken.GetNewJokenNo(intJokenNo, PO_ErrMsg)
+                If intRet < 0 Then
                     Exit Try
                 End If
             End If
