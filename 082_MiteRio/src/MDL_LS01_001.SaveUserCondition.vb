@@ -19,7 +19,7 @@ Partial Module MDL_LS01_001
         Dim col_KEY As New List(Of String)
         Dim col_NM As New List(Of String)
         Dim col_VAL As New List(Of String)
-        Dim lngTanNo As Integer = 0
+        Dim lngJokenNo As Integer = 0
 
         Const LIT_lngAUTHORIZED As Integer = 15
         Const LIT_strDEF_KENMEI As String = "Joken"
@@ -32,26 +32,26 @@ Partial Module MDL_LS01_001
 
             ' A negative result means PO_ErrMsg has already been filled by GetJokenNo, so the save
             ' stops with -255.
-            lngRTN = FK12_Joken.GetJokenNo(PI_JokenNm, lngTanNo, PO_ErrMsg)
+            lngRTN = FK12_Joken.GetJokenNo(PI_JokenNm, lngJokenNo, PO_ErrMsg)
             If lngRTN < 0 Then
                 Exit Try
             Else
 
                 ' The number from GetJokenNo is compared with LIT_lngAUTHORIZED. On a match,
-                ' GetNewJokenNo is called with lngTanNo before the prefix is built, and its own
+                ' GetNewJokenNo is called with lngJokenNo before the prefix is built, and its own
                 ' negative result stops the save.
                 If lngRTN = LIT_lngAUTHORIZED Then
 
-                    lngRTN = FK12_Joken.GetNewJokenNo(lngTanNo, PO_ErrMsg)
+                    lngRTN = FK12_Joken.GetNewJokenNo(lngJokenNo, PO_ErrMsg)
                     If lngRTN < 0 Then
                         Exit Try
                     End If
                 End If
 
-                ' All keys of one saved condition share this prefix. For example, with lngTanNo =
+                ' All keys of one saved condition share this prefix. For example, with lngJokenNo =
                 ' 3 the name is stored under "Joken3_JokenNm" and the first sort key under
                 ' "Joken3_Key1".
-                Dim Joken2Header As String = LIT_strDEF_KENMEI & lngTanNo & "_"
+                Dim Joken2Header As String = LIT_strDEF_KENMEI & lngJokenNo & "_"
 
                 ' Takes update locks on this company's shared LS01 rows (empty TAN_CD) before
                 ' anything is written. In SQL Server an UPDLOCK lasts only as long as the
