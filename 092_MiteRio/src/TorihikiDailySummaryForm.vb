@@ -73,8 +73,8 @@ Public Class TorihikiDailySummaryForm
     Private Enum Denku
         ''' <summary>
         ''' Slip families, in the order FncMakeWkTbl_1 loops over them (0 to 4): sales, receipts,
-        ''' purchases, payments and stock movements. The values are also compared as plain integers
-        ''' (PO_ii = 4 stands for Nyusyu), so renumbering the enum means changing those literals
+        ''' purchases, payments and stock movements. The values are also used as plain integers
+        ''' (the loop index is passed as PO_ii), so renumbering the enum means changing those literals
         ''' too. Nyu and Sha are the two families Cash mode leaves out.
         ''' </summary>
         Uri = 0
@@ -2374,7 +2374,7 @@ lbl_Denku_3:
                     ' PO_ii 4 is Denku.Nyusyu. Indexes 0, 2 and 3 (rows 710, 713 and 712) are
                     ' negated, 711 is not. Example: a sum of -5000 for 713 lines with SUR < 0 is
                     ' written to row 710 as 5000, and a sum of 3000 for 712 becomes -3000.
-                    If PO_ii = 4 Then
+                    If PO_ii = Denku.Nyusyu Then
                         Select Case cntr
 
                             Case 0
@@ -3035,7 +3035,7 @@ lbl_MakeSqlWK_KIN_End:
 
                     ' Same negation as the amount pass, so amount and tax keep matching signs on
                     ' stock rows.
-                    If PO_ii = 4 Then
+                    If PO_ii = Denku.Nyusyu Then
                         Select Case cntr
 
                             Case 0
