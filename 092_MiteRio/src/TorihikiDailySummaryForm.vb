@@ -74,7 +74,7 @@ Public Class TorihikiDailySummaryForm
         ''' <summary>
         ''' Slip families, in the order FncMakeWkTbl_1 loops over them (0 to 4): sales, receipts,
         ''' purchases, payments and stock movements. The values are also used as plain integers
-        ''' (the loop index is passed as PO_ii), so renumbering the enum means changing those literals
+        ''' (the loop index is passed as PI_Denku), so renumbering the enum means changing those literals
         ''' too. Nyu and Sha are the two families Cash mode leaves out.
         ''' </summary>
         Uri = 0
@@ -1662,11 +1662,11 @@ lbl_Denku_3:
 
     End Function
     ''' <summary>
-    ''' Fills SUM_ZEIOFF for family PO_ii, one UPDATE per slip code. Each UPDATE targets the row
+    ''' Fills SUM_ZEIOFF for family PI_Denku, one UPDATE per slip code. Each UPDATE targets the row
     ''' whose DENKU_CD equals strDENKU_CD for this terminal, so the code filtered in the subquery
     ''' and strDENKU_CD must be set together in every case.
     ''' </summary>
-    Private Function MakeSqlWK_KIN(ByVal PO_ii As Integer, ByRef PO_ErrMsg As String) As Integer
+    Private Function MakeSqlWK_KIN(ByVal PI_Denku As Integer, ByRef PO_ErrMsg As String) As Integer
         Dim strSQL As New System.Text.StringBuilder   'SQL文INSERT
         MakeSqlWK_KIN = -255
         Dim strDENKU_CD As String = ""
@@ -1680,7 +1680,7 @@ lbl_Denku_3:
 
 
                 ' cntrMax is the last loop index for the family and mode.
-                Select Case PO_ii
+                Select Case PI_Denku
 
                     Case Denku.Uri
 
@@ -1774,7 +1774,7 @@ lbl_Denku_3:
                     .AppendLine(" SUM(ZEIOFF) AS ZEIOFF ")
                     .AppendLine(" FROM  ")
 
-                    Select Case PO_ii
+                    Select Case PI_Denku
 
                         Case Denku.Uri
                             .AppendLine(" D11_URI_HD AS D11  ")
@@ -1820,7 +1820,7 @@ lbl_Denku_3:
 
                     .AppendLine(" WHERE ")
 
-                    Select Case PO_ii
+                    Select Case PI_Denku
 
 
                         Case Denku.Uri
@@ -1894,7 +1894,7 @@ lbl_Denku_3:
 
                     End Select
 
-                    Select Case PO_ii
+                    Select Case PI_Denku
 
                         Case Denku.Uri
 
@@ -2346,7 +2346,7 @@ lbl_Denku_3:
                     ' scalar subquery in SET requires.
                     .AppendLine(" GROUP BY ")
 
-                    Select Case PO_ii
+                    Select Case PI_Denku
 
                         Case Denku.Uri
                             .AppendLine(" DENKU_CD ")
@@ -2371,10 +2371,10 @@ lbl_Denku_3:
 
                     .AppendLine(" ),0) ")
 
-                    ' PO_ii 4 is Denku.Nyusyu. Indexes 0, 2 and 3 (rows 710, 713 and 712) are
+                    ' PI_Denku 4 is Denku.Nyusyu. Indexes 0, 2 and 3 (rows 710, 713 and 712) are
                     ' negated, 711 is not. Example: a sum of -5000 for 713 lines with SUR < 0 is
                     ' written to row 710 as 5000, and a sum of 3000 for 712 becomes -3000.
-                    If PO_ii = Denku.Nyusyu Then
+                    If PI_Denku = Denku.Nyusyu Then
                         Select Case cntr
 
                             Case 0
@@ -2393,7 +2393,7 @@ lbl_Denku_3:
                     ' The work-table row is matched by DENKU_CD and TANID.
                     .AppendLine(" WHERE ")
 
-                    Select Case PO_ii
+                    Select Case PI_Denku
 
                         Case Denku.Uri
                             .AppendLine(" WLU44_TORIHIKI.DENKU_CD='" & strDENKU_CD & "' AND")
@@ -2443,11 +2443,11 @@ lbl_MakeSqlWK_KIN_End:
 
     End Function
     ''' <summary>
-    ''' Fills SUM_ZEI for family PO_ii. Sales and purchases write their whole group's tax into the
+    ''' Fills SUM_ZEI for family PI_Denku. Sales and purchases write their whole group's tax into the
     ''' base rows 510/520 and 110/120 in one UPDATE each; receipts, payments and stock update one
     ''' row per code, as MakeSqlWK_KIN does.
     ''' </summary>
-    Private Function MakeSqlWK_ZEI(ByVal PO_ii As Integer, ByRef PO_ErrMsg As String) As Integer
+    Private Function MakeSqlWK_ZEI(ByVal PI_Denku As Integer, ByRef PO_ErrMsg As String) As Integer
         Dim strSQL As New System.Text.StringBuilder   'SQL文INSERT
         MakeSqlWK_ZEI = -255
         Dim strDENKU_CD As String = ""
@@ -2459,7 +2459,7 @@ lbl_MakeSqlWK_KIN_End:
             With strSQL
 
 
-                Select Case PO_ii
+                Select Case PI_Denku
                     Case Denku.Uri
 
                         If MDL_LU44_Main.m_Joken.Torihiki = MDL_LU44_001.enmJokenTorihiki.All Then
@@ -2543,7 +2543,7 @@ lbl_MakeSqlWK_KIN_End:
                     .AppendLine("ISNULL(( ")
                     .AppendLine(" SELECT ")
                     '行毎判定
-                    Select Case PO_ii
+                    Select Case PI_Denku
 
                         Case Denku.Uri
                             ' With per-row tax on, the per-line ZEI column is summed; otherwise
@@ -2579,7 +2579,7 @@ lbl_MakeSqlWK_KIN_End:
 
                     .AppendLine(" FROM  ")
 
-                    Select Case PO_ii
+                    Select Case PI_Denku
 
                         Case Denku.Uri
                             .AppendLine(" D11_URI_HD AS D11  ")
@@ -2622,7 +2622,7 @@ lbl_MakeSqlWK_KIN_End:
                     End Select
 
                     .AppendLine(" WHERE ")
-                    Select Case PO_ii
+                    Select Case PI_Denku
 
 
                         Case Denku.Uri
@@ -2693,7 +2693,7 @@ lbl_MakeSqlWK_KIN_End:
 
                     End Select
 
-                    Select Case PO_ii
+                    Select Case PI_Denku
 
                         Case Denku.Uri
 
@@ -3035,7 +3035,7 @@ lbl_MakeSqlWK_KIN_End:
 
                     ' Same negation as the amount pass, so amount and tax keep matching signs on
                     ' stock rows.
-                    If PO_ii = Denku.Nyusyu Then
+                    If PI_Denku = Denku.Nyusyu Then
                         Select Case cntr
 
                             Case 0
@@ -3051,7 +3051,7 @@ lbl_MakeSqlWK_KIN_End:
 
                     .AppendLine(" WHERE ")
 
-                    Select Case PO_ii
+                    Select Case PI_Denku
 
                         Case Denku.Uri
 
@@ -3104,13 +3104,13 @@ lbl_MakeSqlWK_ZEI_End:
 
     End Function
     ''' <summary>
-    ''' Inserts one total row for family PO_ii by summing that family's work rows for this terminal.
+    ''' Inserts one total row for family PI_Denku by summing that family's work rows for this terminal.
     ''' The total rows use codes "5", "6", "1", "3" and "7"; as strings they sort before their
     ''' family's three-digit codes ("5" &lt; "510"), so a range like 510 to 523 never counts a total
     ''' row. Must run after the amount and tax passes. SUM skips NULL amounts and gives NULL if the
     ''' family has no rows.
     ''' </summary>
-    Private Function MakeSqlWK_TOTAL(ByVal PO_ii As Integer, ByRef PO_ErrMsg As String) As Integer
+    Private Function MakeSqlWK_TOTAL(ByVal PI_Denku As Integer, ByRef PO_ErrMsg As String) As Integer
         Dim strSQL As New System.Text.StringBuilder   'SQL文INSERT
         MakeSqlWK_TOTAL = -255
 
@@ -3118,7 +3118,7 @@ lbl_MakeSqlWK_ZEI_End:
 
             With strSQL
 
-                Select Case PO_ii
+                Select Case PI_Denku
 
                     Case Denku.Uri
 
