@@ -274,7 +274,7 @@ Exit_PrintDataGoukei:
                                 ) As Integer
 
         Dim strMsg As String = ""
-        Dim iPageChangeFlg As Boolean                     'ページ変更フラグ
+        Dim blnKaiPage As Boolean                     'ページ変更フラグ
         Dim xlsOutRow As Integer            'Excel出力の行番号
 
         PrintRowGoukei = -255
@@ -283,11 +283,11 @@ Exit_PrintDataGoukei:
             With XlsxReport1
 
                 '-------- キー変更でページ変わる場合
-                iPageChangeFlg = KaiPageGoukei()
+                blnKaiPage = KaiPageGoukei()
 
                 xlsOutRow = m_xlsOutRowCount
                 '- データ書き込み
-                If iPageChangeFlg Or PI_PrintKey1 Then
+                If blnKaiPage Or PI_PrintKey1 Then
                     .Cell("**並べ替え１コード", 0, xlsOutRow).Value = CStr(PI_row("KEY1_CD")).Trim
                     .Cell("**並べ替え１名称", 0, xlsOutRow).Value = CStr(PI_row("KEY1_NM"))
                 Else
@@ -297,7 +297,7 @@ Exit_PrintDataGoukei:
                         .Cell("**並べ替え１名称", 0, xlsOutRow).Value = CStr(PI_row("KEY1_NM"))
                     End If
                 End If
-                If iPageChangeFlg Or PI_PrintKey2 Then
+                If blnKaiPage Or PI_PrintKey2 Then
                     .Cell("**並べ替え２コード", 0, xlsOutRow).Value = CStr(PI_row("KEY2_CD")).Trim
                     .Cell("**並べ替え２名称", 0, xlsOutRow).Value = CStr(PI_row("KEY2_NM"))
                 Else
