@@ -639,17 +639,17 @@ Partial Public Class FRM_LU54_001
   ''' </summary>
   Private Function MakeSunpouMoji(ByVal PI_dr As DataRow) As String
 
-    Dim blnSunpouHyoji As Integer
+    Dim intSunpouHyoji As Integer
     Dim enmJurKeiFl As FKDef.genmJurKeiFl
     ' The upper bound is 3, so the array holds four elements, one per SUNPOU column.
     Dim decSunpou(3) As Decimal    '入数(受注:個数,入数,丈,長さ)
     Dim strSunpouMoji As String = ""
 
     ' These columns must not be DBNull, since CType of DBNull to Integer or Decimal throws.
-    blnSunpouHyoji = CType(PI_dr("SUNPOU_INJI_FL"), Integer)
+    intSunpouHyoji = CType(PI_dr("SUNPOU_INJI_FL"), Integer)
     enmJurKeiFl = CType(PI_dr("JUR_KEI_FL"), FKDef.genmJurKeiFl)
 
-    If blnSunpouHyoji = 0 Then
+    If intSunpouHyoji = 0 Then
       decSunpou(0) = CType(PI_dr("SUNPOU_1"), Decimal)
       decSunpou(1) = CType(PI_dr("SUNPOU_2"), Decimal)
       decSunpou(2) = CType(PI_dr("SUNPOU_3"), Decimal)
