@@ -211,7 +211,7 @@ Public Class FRM_M59_001
 
     End Sub
 
-    Private Sub FRM_M32_001_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub FRM_M59_001_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
         ' SubChangeMode makes F5 usable only in Kakutei mode with update permission, so the
         ' confirmation appears only while prices can be edited.
         If Me.btnF5.Enabled Then
