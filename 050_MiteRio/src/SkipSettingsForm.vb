@@ -191,7 +191,7 @@ Public Class SkipSettingsForm
     '戻り値：
     '備考：
     '*****************************************
-    Private Sub FRM_M32_001_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub FRM_C11_001_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
         'ログINI書き込み
         FK01_WriteOpeLog("終了", "")
