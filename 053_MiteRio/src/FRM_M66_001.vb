@@ -194,7 +194,7 @@ Public Class FRM_M66_001
 
     End Sub
 
-    Private Sub FRM_M32_001_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub FRM_M66_001_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
 
         ' F5 is enabled only while a product is displayed with save permission, so only then is
         ' leaving confirmed. Answering No puts the editor back.
