@@ -219,7 +219,7 @@ Public Class FRM_M66_001
 
     End Sub
 
-    Private Sub FRM_M52_001_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
+    Private Sub FRM_M66_001_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         If GetCustomControlIsDroppedDown(sender) Then Exit Sub
         If Me.Enabled = False Then Exit Sub
 
