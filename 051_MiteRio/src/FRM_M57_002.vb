@@ -71,7 +71,7 @@ Public Class FRM_M57_002
     '*********************************************************************************
     '*	処理名　：ファンクションキー入力処理
     '*********************************************************************************
-    Private Sub FRM_M57_003_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub FRM_M57_002_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
 
         Select Case e.KeyCode
             Case Keys.Enter
