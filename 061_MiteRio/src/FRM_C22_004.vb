@@ -55,7 +55,7 @@ Public Class FRM_C22_004
     ''' Saved Top and Left replace the CenterParent placement; when the keys are missing or empty,
     ''' the window stays centered on its owner.
     ''' </summary>
-    Private Sub FRM_C22_003_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub FRM_C22_004_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         Dim WW_ERR_MSG As String = "" '例外用エラーメッセージ
         Dim WW_TEXT As String = ""   '汎用
