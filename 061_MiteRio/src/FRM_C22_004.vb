@@ -101,7 +101,7 @@ Public Class FRM_C22_004
     ''' <summary>
     ''' Section and key names must match those read in Load, or the position is not restored.
     ''' </summary>
-    Private Sub FRM_C22_003_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub FRM_C22_004_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
         'ウィンドウの設定を保存
         Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop_M", CStr(Me.Top))
         Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft_M", CStr(Me.Left))
