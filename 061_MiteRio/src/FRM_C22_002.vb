@@ -474,7 +474,7 @@ Public Class FRM_C22_002
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub btnDelColumn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelRow.Click
+    Private Sub btnDelRow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelRow.Click
 
         Dim sht As FarPoint.Win.Spread.SheetView = spdOutputItem.ActiveSheet
 
