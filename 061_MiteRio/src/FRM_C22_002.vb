@@ -538,7 +538,7 @@ Public Class FRM_C22_002
     ''' (項目設定)右クリックメニューの「項目を上に移動」のクリックイベント
     ''' </summary>
     ''' <remarks></remarks>
-    Private Sub menuItemToUpt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuItemToUp.Click
+    Private Sub menuItemToUp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuItemToUp.Click
         btnMoveUp_Click(Nothing, Nothing)
     End Sub
 
