@@ -371,7 +371,7 @@ Public Class FRM_LU51_002
     End Sub
 
     '完納チェック時のみ完納日を入力可
-    Private Sub chkeKanno_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles chkKanno.CheckedChanged
+    Private Sub chkKanno_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles chkKanno.CheckedChanged
         ' Unticking clears both completion dates, so SetJoken stores them as "".
         If chkKanno.Checked = True Then
             Me.txtSumiYmdFr.ReadOnly = False
