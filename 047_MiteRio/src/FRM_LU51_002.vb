@@ -336,7 +336,7 @@ Public Class FRM_LU51_002
     End Sub
 
     '分類コード範囲のチェック
-    Private Sub txtHinCdFr_Validated(sender As Object, e As System.EventArgs) Handles txtHinBnrCd2Fr.Validated, txtHinBnrCd3Fr.Validated, txtHinBnrCd1Fr.Validated
+    Private Sub txtHinBnrCdFr_Validated(sender As Object, e As System.EventArgs) Handles txtHinBnrCd2Fr.Validated, txtHinBnrCd3Fr.Validated, txtHinBnrCd1Fr.Validated
         Dim FrControl As Ctl_GcCdBox
         Dim ToControl As Ctl_GcCdBox
         Dim FrControlRm As Label
