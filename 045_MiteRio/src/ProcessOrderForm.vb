@@ -1778,7 +1778,7 @@ Public Class ProcessOrderForm
         End If
     End Sub
 
-    Private Sub txtDenYmdFr_Validated(sender As Object, e As EventArgs) Handles txtChgYmdFr.Validated
+    Private Sub txtChgYmdFr_Validated(sender As Object, e As EventArgs) Handles txtChgYmdFr.Validated
 
         With txtChgYmdFr
             With txtChgYmdTo
