@@ -1829,7 +1829,7 @@ Public Class FRM_DL61_001
 
     '備考：
     '--------------------------------------------------------------------------------
-    Private Sub txtDenYmdFr_Validated(sender As Object, e As EventArgs) Handles txtChgYmdFr.Validated
+    Private Sub txtChgYmdFr_Validated(sender As Object, e As EventArgs) Handles txtChgYmdFr.Validated
         With txtChgYmdFr
             With txtChgYmdTo
                 If .Text.Trim <> "" Then
