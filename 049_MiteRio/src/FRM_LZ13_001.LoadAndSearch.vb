@@ -396,7 +396,7 @@ Partial Public Class FRM_LZ13_001
             g_frm = New FRM_LZ13_002
             ' Only OK re-runs the search with the new detail conditions. Cancel leaves the current
             ' list unchanged.
-            If g_frm.ShowDialog(CType(Me, Windows.Forms.IWin32Window)) = Windows.Forms.DialogResult.OK Then
+            If g_frm.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
 
                 '再表示処理の実行
                 Call btnSearch_Click(Nothing, Nothing)
