@@ -49,8 +49,8 @@ namespace MiteRio
                 }
 
                 //--<v12.0>--//
-                if ((decimal.Compare(-999999999m, (decimal)decZei) > 0 || decimal.Compare((decimal)decZei, 9999999999m) > 0) || 
-                    (decimal.Compare(-999999999m, (decimal)decZeioff) > 0 || decimal.Compare((decimal)decZeioff, 9999999999m) > 0)) 
+                if ((decimal.Compare(-999999999m, decZei) > 0 || decimal.Compare(decZei, 9999999999m) > 0) || 
+                    (decimal.Compare(-999999999m, decZeioff) > 0 || decimal.Compare(decZeioff, 9999999999m) > 0)) 
                 {
                     bOverFlow = true;
                 }
