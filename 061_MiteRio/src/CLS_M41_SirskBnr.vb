@@ -308,7 +308,7 @@ Public Class CLS_M41_SirskBnr
                 ' A transaction is opened only when this function also commits. Otherwise the
                 ' statement joins whatever transaction the caller already has.
                 ComErr = m_Com01.BeginTrans()
-                If ComErr <> 0 Then
+                If ComErr <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
@@ -433,7 +433,7 @@ Public Class CLS_M41_SirskBnr
                 ' This is opened before the lock, so the UPDLOCK in FncLockMyRec lasts until
                 ' Commit or RollBack here.
                 ComErr = m_Com01.BeginTrans()
-                If ComErr <> 0 Then
+                If ComErr <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
@@ -565,7 +565,7 @@ Public Class CLS_M41_SirskBnr
                 ' The transaction starts only after the usage check passed. A category still in
                 ' use therefore never opens one.
                 ComErr = m_Com01.BeginTrans()
-                If ComErr <> 0 Then
+                If ComErr <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
@@ -783,7 +783,7 @@ Public Class CLS_M41_SirskBnr
                 ComErr = m_Com01.ExecuteAdapter(Sql, Ds, "")
                 ' Ok means at least one row in the checked table uses this code. The function then
                 ' exits with the usage message and RtnInt is not set to 0.
-                If ComErr = 0 Then
+                If ComErr = Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "この仕入先分類は" & ChkTblNm & "で使用されているため削除できません"
                     PO_ErrMsg &= "(仕入先分類コード[" & PI_DelCd & "])"
                     RtnInt = 15
