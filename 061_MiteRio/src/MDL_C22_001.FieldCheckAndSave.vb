@@ -230,11 +230,11 @@ Partial Module MDL_C22_001
                 strSQL.AppendLine(")")
 
                 errCod = gcnnMain.RunSql(strSQL.ToString, 0)
-                If errCod <> 0 Then
+                If errCod <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "運用設定マスタの追加に失敗しました。"
                     Exit Function
                 End If
-            ElseIf errCod <> 0 Then
+            ElseIf errCod <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "運用設定マスタの更新に失敗しました。"
                 Exit Function
             End If
