@@ -1671,7 +1671,7 @@ ExitCaller:
 
             '一括削除
             typErr = gcnnMain.BeginTrans()
-            If typErr <> 0 Then
+            If typErr <> Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Function
             End If
