@@ -495,7 +495,7 @@ Module VoucherDeleter
                 strSQL.AppendLine("WK.DATA_NO IS NOT NULL AND  ")
                 strSQL.AppendLine("CUT.KAISYA_CD ='" & SqlQuote(gstrKaiCd) & "' ")
                 rtn = gcnnMain.RunSql(strSQL.ToString, 0)
-                If rtn <> 0 Then
+                If rtn <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "切断ﾃﾞｰﾀの削除に失敗しました" & strTableName(i)
                     Exit Function
                 End If
@@ -619,7 +619,7 @@ Module VoucherDeleter
                 strSQL.AppendLine("WK.DATA_NO IS NOT NULL AND  ")
                 strSQL.AppendLine("NYK.KAISYA_CD ='" & SqlQuote(gstrKaiCd) & "' ")
                 rtn = gcnnMain.RunSql(strSQL.ToString, 0)
-                If rtn <> 0 Then
+                If rtn <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "入金ﾃﾞｰﾀの削除に失敗しました" & strTableName(i)
                     Exit Function
                 End If
