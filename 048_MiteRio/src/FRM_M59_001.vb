@@ -2408,7 +2408,7 @@ Public Class FRM_M59_001
                 Dim rowCnt As Integer
 
                 ' The bottom row is left out of the bubble sort when its size 1 cell is empty.
-                If .Cells(.RowCount - 1, 2).Value Is Nothing Then
+                If .Cells(.RowCount - 1, enmCol.ToSunpou_1).Value Is Nothing Then
                     rowCnt = .RowCount - 2
                 Else
                     rowCnt = .RowCount - 1
@@ -2420,7 +2420,7 @@ Public Class FRM_M59_001
                     For cnt2 As Integer = 0 To rowCnt - (1 + cnt)
                         ' Compares size 1 only, since column 2 is ToSunpou_1. Empty cells count as
                         ' 0.
-                        If CDec(.Cells(cnt2, 2).Value) > CDec(.Cells(cnt2 + 1, 2).Value) Then
+                        If CDec(.Cells(cnt2, enmCol.ToSunpou_1).Value) > CDec(.Cells(cnt2 + 1, enmCol.ToSunpou_1).Value) Then
                             .MoveRow(cnt2, cnt2 + 1, True)
                         End If
                     Next
