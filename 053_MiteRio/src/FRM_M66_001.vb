@@ -760,7 +760,7 @@ Public Class FRM_M66_001
             With spdMeisai.ActiveSheet
                 .AddRows(.RowCount, 1)
                 WK_ADDROW = .RowCount - 1
-                .Cells(WK_ADDROW, 0).StyleName = C_STYLENAME_DELCHK
+                .Cells(WK_ADDROW, CInt(enmCol.DelBtn)).StyleName = C_STYLENAME_DELCHK
                 ' Same order as when loading: text style for HinCd to the last column first, then
                 ' the dimension and quantity styles on top of it.
                 .Cells(WK_ADDROW, CInt(enmCol.HinCd), WK_ADDROW, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT
@@ -1930,7 +1930,7 @@ Catch_Sonota:
                 ' Column 4 is Sunpou_3. Hiding it does not drop it from the save, which still
                 ' reads its value, and Left and Right navigation skip hidden columns.
                 If gunyUSE_SUNPOU_3 = 0 Then
-                    spdMeisai.ActiveSheet.Columns(4).Visible = False
+                    spdMeisai.ActiveSheet.Columns(CInt(enmCol.Sunpou_3)).Visible = False
                 End If
 
                 ' Enabled before ShowEditor so that the editor can take focus, as in the
