@@ -686,15 +686,15 @@ Public Class ProcessOrderForm
                 For i As Integer = 0 To m_dtDenpyo.Rows.Count - 1
                     Dim dr As DataRow = m_dtDenpyo.Rows(i)
 
-                    .Cells(i, 0).Text = Com06_DayFmt(dr("DEN_YMD").ToString)
-                    .Cells(i, 1).Text = dr("DEN_NO").ToString
-                    .Cells(i, 2).Text = dr("KAKOU_FL").ToString
-                    .Cells(i, 3).Text = dr("ZAI_SYU_FL").ToString
-                    .Cells(i, 4).Text = dr("KAKOUSYU_NM").ToString
-                    .Cells(i, 5).Text = dr("SIRSK_NM1").ToString
-                    .Cells(i, 6).Text = dr("NOUNYU_NM1").ToString
-                    .Cells(i, 7).Text = dr("TAN_RM").ToString
-                    .Cells(i, 8).Text = dr("INPMAN_RM").ToString
+                    .Cells(i, enmCol.DenYmd).Text = Com06_DayFmt(dr("DEN_YMD").ToString)
+                    .Cells(i, enmCol.DenNo).Text = dr("DEN_NO").ToString
+                    .Cells(i, enmCol.KakouFl).Text = dr("KAKOU_FL").ToString
+                    .Cells(i, enmCol.ZaiSyuFl).Text = dr("ZAI_SYU_FL").ToString
+                    .Cells(i, enmCol.KakouSyuNm).Text = dr("KAKOUSYU_NM").ToString
+                    .Cells(i, enmCol.SirskNm1).Text = dr("SIRSK_NM1").ToString
+                    .Cells(i, enmCol.NounyuNm1).Text = dr("NOUNYU_NM1").ToString
+                    .Cells(i, enmCol.TanNm).Text = dr("TAN_RM").ToString
+                    .Cells(i, enmCol.InpmanRm).Text = dr("INPMAN_RM").ToString
 
                     '処理中ダイアログ
                     If Not (m_frmSyori Is Nothing) Then
