@@ -1882,7 +1882,7 @@ Public Class FRM_DL61_001
         ' decimals and then trimmed.
         Dim SunpouInjiFl As FKDef.genmSunpouInjiFl
         Dim wSunpou As Decimal() = New Decimal(3) {}
-        Dim wTemp As String = ""
+        Dim wSunpouMoji As String = ""
         Dim wTanni As String() = {"", "", "", ""}
 
         Select Case PI_SunpouKbn
@@ -1929,58 +1929,58 @@ Public Class FRM_DL61_001
             End Select
 
             If wSunpou(0) <> 0 Then
-                wTemp &= ToCurrency(ToEffectiveDigit_Zero(Str(wSunpou(0)), 2)). _
+                wSunpouMoji &= ToCurrency(ToEffectiveDigit_Zero(Str(wSunpou(0)), 2)). _
                                 TrimEnd(New [Char]() {"0"c}). _
                                 TrimEnd(New [Char]() {"."c})
-                wTemp &= wTanni(0)
+                wSunpouMoji &= wTanni(0)
             End If
             ' A separator is added only once something has been written, so leading zero
             ' dimensions leave no " x ".
-            If wTemp <> "" Then
+            If wSunpouMoji <> "" Then
                 If wSunpou(1) <> 0 Then
-                    wTemp &= " x " & ToCurrency(ToEffectiveDigit_Zero(Str(wSunpou(1)), 2)). _
+                    wSunpouMoji &= " x " & ToCurrency(ToEffectiveDigit_Zero(Str(wSunpou(1)), 2)). _
                                 TrimEnd(New [Char]() {"0"c}). _
                                 TrimEnd(New [Char]() {"."c})
-                    wTemp &= wTanni(1)
+                    wSunpouMoji &= wTanni(1)
                 End If
             Else
                 If wSunpou(1) <> 0 Then
-                    wTemp &= ToCurrency(ToEffectiveDigit_Zero(Str(wSunpou(1)), 2)). _
+                    wSunpouMoji &= ToCurrency(ToEffectiveDigit_Zero(Str(wSunpou(1)), 2)). _
                                 TrimEnd(New [Char]() {"0"c}). _
                                 TrimEnd(New [Char]() {"."c})
-                    wTemp &= wTanni(1)
+                    wSunpouMoji &= wTanni(1)
                 End If
             End If
 
-            If wTemp <> "" Then
+            If wSunpouMoji <> "" Then
                 If wSunpou(2) <> 0 Then
-                    wTemp &= " x " & ToCurrency(ToEffectiveDigit_Zero(Str(wSunpou(2)), 2)). _
+                    wSunpouMoji &= " x " & ToCurrency(ToEffectiveDigit_Zero(Str(wSunpou(2)), 2)). _
                                 TrimEnd(New [Char]() {"0"c}). _
                                 TrimEnd(New [Char]() {"."c})
-                    wTemp &= wTanni(2)
+                    wSunpouMoji &= wTanni(2)
                 End If
             Else
                 If wSunpou(2) <> 0 Then
-                    wTemp &= ToCurrency(ToEffectiveDigit_Zero(Str(wSunpou(2)), 2)). _
+                    wSunpouMoji &= ToCurrency(ToEffectiveDigit_Zero(Str(wSunpou(2)), 2)). _
                                 TrimEnd(New [Char]() {"0"c}). _
                                 TrimEnd(New [Char]() {"."c})
-                    wTemp &= wTanni(2)
+                    wSunpouMoji &= wTanni(2)
                 End If
             End If
 
-            If wTemp <> "" Then
+            If wSunpouMoji <> "" Then
                 If wSunpou(3) <> 0 Then
-                    wTemp &= " x " & ToCurrency(ToEffectiveDigit_Zero(Str(wSunpou(3)), 2)). _
+                    wSunpouMoji &= " x " & ToCurrency(ToEffectiveDigit_Zero(Str(wSunpou(3)), 2)). _
                                 TrimEnd(New [Char]() {"0"c}). _
                                 TrimEnd(New [Char]() {"."c})
-                    wTemp &= wTanni(3)
+                    wSunpouMoji &= wTanni(3)
                 End If
             Else
                 If wSunpou(3) <> 0 Then
-                    wTemp &= ToCurrency(ToEffectiveDigit_Zero(Str(wSunpou(3)), 2)). _
+                    wSunpouMoji &= ToCurrency(ToEffectiveDigit_Zero(Str(wSunpou(3)), 2)). _
                                 TrimEnd(New [Char]() {"0"c}). _
                                 TrimEnd(New [Char]() {"."c})
-                    wTemp &= wTanni(3)
+                    wSunpouMoji &= wTanni(3)
                 End If
             End If
 
@@ -1988,22 +1988,22 @@ Public Class FRM_DL61_001
             '寸法印字をしない場合
             '1~4まで、規格欄から取得
             If CStr(PI_dr("KIKAKU")).Trim <> "" Then
-                wTemp &= CStr(PI_dr("KIKAKU")).Trim
+                wSunpouMoji &= CStr(PI_dr("KIKAKU")).Trim
             End If
             If CDec(PI_dr("SUNPOU_4")) <> 0 Then
-                If wTemp <> "" Then
-                    wTemp &= " x "
+                If wSunpouMoji <> "" Then
+                    wSunpouMoji &= " x "
                 End If
-                wTemp &= ToCurrency(ToEffectiveDigit_Zero(Str(CStr(PI_dr("SUNPOU_4"))), 2)). _
+                wSunpouMoji &= ToCurrency(ToEffectiveDigit_Zero(Str(CStr(PI_dr("SUNPOU_4"))), 2)). _
                     TrimEnd(New [Char]() {"0"c}). _
                     TrimEnd(New [Char]() {"."c})
-                wTemp &= wTanni(3)
+                wSunpouMoji &= wTanni(3)
             End If
 
         End If
 
 
-        Return wTemp
+        Return wSunpouMoji
 
     End Function
 
