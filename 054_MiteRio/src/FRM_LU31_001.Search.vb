@@ -663,8 +663,8 @@ Partial Public Class FRM_LU31_001
                             Dim drIdx As Integer = dt.Rows.IndexOf(dr)
 
                             Dim i1 As Integer = drIdx
-                            Dim tmpDataType As Integer = 0
-                            Dim tmpDataNo As Integer = 0
+                            Dim prevDataType As Integer = 0
+                            Dim prevDataNo As Integer = 0
                             ' Walks forward from the first matching row and stops at the first row
                             ' for another customer. All of a customer's rows must therefore be
                             ' contiguous in dt; any row of that customer after a different
@@ -673,8 +673,8 @@ Partial Public Class FRM_LU31_001
                                 ' A slip is keyed by DATA_TYPE plus DATA_NO. The running pair
                                 ' starts at 0/0, and the first row of a customer never closes a
                                 ' slip because of the i1 <> drIdx check below.
-                                If tmpDataType = CType(dt.Rows(i1).Item("DATA_TYPE"), Integer) And _
-                                                tmpDataNo = CType(dt.Rows(i1).Item("DATA_NO"), Integer) Then
+                                If prevDataType = CType(dt.Rows(i1).Item("DATA_TYPE"), Integer) And _
+                                                prevDataNo = CType(dt.Rows(i1).Item("DATA_NO"), Integer) Then
                                 Else
                                     ' On a slip change, the previous slip is closed: its subtotal
                                     ' row is written (except in detail mode), it is added to the
@@ -709,8 +709,8 @@ Partial Public Class FRM_LU31_001
 
                                 CalcAddDenKei(dt.Rows(i1))
 
-                                tmpDataType = dt.Rows(i1).Item("DATA_TYPE")
-                                tmpDataNo = dt.Rows(i1).Item("DATA_NO")
+                                prevDataType = dt.Rows(i1).Item("DATA_TYPE")
+                                prevDataNo = dt.Rows(i1).Item("DATA_NO")
                                 i1 += 1
                             Loop
                             ' The loop ends without closing the last slip, so its subtotal is
