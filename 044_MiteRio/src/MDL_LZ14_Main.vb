@@ -31,7 +31,7 @@ Module MDL_LZ14_Main
     <STAThread()>
     Sub Main()
         Dim SbMsgErr As String = ""
-        Dim Flag As String
+        Dim strMutexName As String
 
         Dim bMutex As Boolean = False
 
@@ -42,8 +42,8 @@ Module MDL_LZ14_Main
             ' The name is built from the folder and the EXE name with backslashes removed. A
             ' backslash in a mutex name is read as a namespace separator. The same EXE started
             ' from another folder gets a different name and is not blocked.
-            Flag = Replace(My.Application.Info.DirectoryPath + My.Application.Info.AssemblyName + ".exe", "\", "")
-            m_mutex = New Mutex(False, Flag)      '2重起動禁止 Mutex名はEXE名と同名
+            strMutexName = Replace(My.Application.Info.DirectoryPath + My.Application.Info.AssemblyName + ".exe", "\", "")
+            m_mutex = New Mutex(False, strMutexName)      '2重起動禁止 Mutex名はEXE名と同名
 
             ' A timeout of 0 means no waiting: if another instance holds the mutex, this returns
             ' False at once.
