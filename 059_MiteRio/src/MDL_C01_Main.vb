@@ -51,7 +51,7 @@ Module MDL_C01_Main
     <STAThread()>
     Sub Main()
         Dim SbMsgErr As String = ""
-        Dim Flag As String
+        Dim strMutexName As String
 
         Dim bMutex As Boolean = False
 
@@ -59,8 +59,8 @@ Module MDL_C01_Main
 
             bMutex = False
 
-            Flag = Replace(My.Application.Info.DirectoryPath + My.Application.Info.AssemblyName + ".exe", "\", "")
-            m_mutex = New Mutex(False, Flag)      '2重起動禁止 Mutex名はEXE名と同名
+            strMutexName = Replace(My.Application.Info.DirectoryPath + My.Application.Info.AssemblyName + ".exe", "\", "")
+            m_mutex = New Mutex(False, strMutexName)      '2重起動禁止 Mutex名はEXE名と同名
 
             If m_mutex.WaitOne(0, False) = False Then
                 bMutex = False
