@@ -1204,7 +1204,7 @@ Public Class FRM_M59_001
     ''' <summary>
     ''' キーイベント-検索用
     ''' </summary>
-    Private Sub txtJigyouCd_KeyDown(sender As Object, e As KeyEventArgs) Handles txtItiranNum.KeyDown, txtItiranNum.KeyDownArrow,
+    Private Sub txtItiran_KeyDown(sender As Object, e As KeyEventArgs) Handles txtItiranNum.KeyDown, txtItiranNum.KeyDownArrow,
                                                                                  txtItiranSunpou.KeyDown, txtItiranSunpou.KeyDownArrow
         FncItiranKeyDown(sender, e)
     End Sub
