@@ -1268,7 +1268,7 @@ Public Class FRM_M57_001
 
     End Sub
 
-    Private Sub txtJigyouCd_KeyDown(sender As Object, e As KeyEventArgs) Handles txtItiranMstCd.KeyDown, txtItiranNum.KeyDown, txtItiranNm.KeyDown
+    Private Sub txtItiran_KeyDown(sender As Object, e As KeyEventArgs) Handles txtItiranMstCd.KeyDown, txtItiranNum.KeyDown, txtItiranNm.KeyDown
         Dim wErrMsg As String = ""
 
         Try
