@@ -868,7 +868,7 @@ Public Class FRM_M66_001
 
     End Sub
 
-    Private Sub txtJigyouCd_KeyDown(sender As Object, e As KeyEventArgs) Handles txtItiranHinCd.KeyDown, txtItiranKouseiSur.KeyDown, txtItiranKouseiSur.KeyDownArrow, txtItiranSunpou.KeyDown
+    Private Sub txtItiran_KeyDown(sender As Object, e As KeyEventArgs) Handles txtItiranHinCd.KeyDown, txtItiranKouseiSur.KeyDown, txtItiranKouseiSur.KeyDownArrow, txtItiranSunpou.KeyDown
 
         Dim WK_ERR_MSG As String = ""
 
