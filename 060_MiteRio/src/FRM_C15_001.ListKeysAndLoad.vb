@@ -176,7 +176,7 @@ Partial Public Class FRM_C15_001
     ''' Every inline editor shares one navigation routine, so keys behave the same whichever editor
     ''' is shown.
     ''' </summary>
-    Private Sub txtJigyouCd_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles _
+    Private Sub txtItiran_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles _
         txtItiranMstCd.KeyDown,
         txtItiranStr.KeyDown,
         txtItiranDate.KeyDown,
