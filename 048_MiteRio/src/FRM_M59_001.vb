@@ -2338,7 +2338,7 @@ Public Class FRM_M59_001
         End Try
 
     End Sub
-    Private Sub txtTokskCd_KeyDown(sender As Object, e As KeyEventArgs) Handles _
+    Private Sub txtKousyuKeijouCd_KeyDown(sender As Object, e As KeyEventArgs) Handles _
         txtKeijouCd.KeyDown,
         txtKousyuCd.KeyDown
 
