@@ -2356,7 +2356,7 @@ Public Class FRM_M59_001
         End If
 
     End Sub
-    Private Sub txtTokskCd_SansyoSelected(ByRef sender As Object, ByVal Cd As String) _
+    Private Sub txtKousyuKeijouCd_SansyoSelected(ByRef sender As Object, ByVal Cd As String) _
     Handles txtKeijouCd.SansyoSelected,
                 txtKousyuCd.SansyoSelected
 
