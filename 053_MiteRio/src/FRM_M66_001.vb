@@ -822,7 +822,7 @@ Public Class FRM_M66_001
 
     End Sub
 
-    Private Sub txtCd_Enter(sender As Object, e As EventArgs) Handles txtKanseiHinCd.Enter
+    Private Sub txtKanseiHinCd_Enter(sender As Object, e As EventArgs) Handles txtKanseiHinCd.Enter
 
         Select Case CType(sender, Control).Name
             Case "txtKanseiHinCd"
