@@ -454,7 +454,7 @@ NextToksk:
 #End Region
 
 #Region "店舗Form-Leave"
-    Private Sub txtseqskCdFr_Validated(ByVal sender As System.Object, _
+    Private Sub txtSeqskCdFr_Validated(ByVal sender As System.Object, _
                                        ByVal e As System.EventArgs) Handles txtSeqskCdFr.Validated
 
         'ToがFromより前になっていたらFromの値に初期化
