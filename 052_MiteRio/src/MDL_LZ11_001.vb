@@ -423,7 +423,7 @@ Module MDL_LZ11_001
         ' join M52, so only the Hin group can be used. Because the Souko group is left out, the
         ' last price is taken across all warehouses, not only SoukoCd.
         Dim StrSql As New StringBuilder
-        Dim SetWhereHeder() As enmWhere = {enmWhere.Hin}
+        Dim SetWhereHeader() As enmWhere = {enmWhere.Hin}
 
         StrSql.Length = 0
         ' The latest purchase is picked in three steps. ① finds the latest DEN_YMD up to KijunYmd
@@ -458,7 +458,7 @@ Module MDL_LZ11_001
         StrSql.AppendLine(" WHERE  ")
         StrSql.AppendLine(" R31.DEN_YMD <= '" & EscapeSqlStr(m_Joken.KijunYmd) & "' AND ")
         StrSql.AppendLine(" R31.DENKU_CD IN('" & FK01.GC_SIR_DENKU_K_SIR & "','" & FK01.GC_SIR_DENKU_G_SIR & "') AND ")
-        StrSql.AppendLine(SubMakeSql_Joken(SetWhereHeder))
+        StrSql.AppendLine(SubMakeSql_Joken(SetWhereHeader))
         StrSql.AppendLine(" R31.KAISYA_CD='" & FK01.gstrKaiCd & "' ")
         StrSql.AppendLine(" GROUP BY  ")
         StrSql.AppendLine(" R31.HIN_CD ")
@@ -470,7 +470,7 @@ Module MDL_LZ11_001
         StrSql.AppendLine(" M1.MAX_DEN_YMD = R31.DEN_YMD AND  ")
         StrSql.AppendLine(" R31.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
         StrSql.AppendLine(" WHERE  ")
-        StrSql.AppendLine(SubMakeSql_Joken(SetWhereHeder))
+        StrSql.AppendLine(SubMakeSql_Joken(SetWhereHeader))
         StrSql.AppendLine(" R31.DEN_YMD <= '" & EscapeSqlStr(m_Joken.KijunYmd) & "' AND R31.KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
         StrSql.AppendLine(" GROUP BY  ")
         StrSql.AppendLine(" R31.HIN_CD,M1.MAX_DEN_YMD ")
@@ -480,7 +480,7 @@ Module MDL_LZ11_001
         StrSql.AppendLine(" M2.MAX_DATA_NO = R31.DATA_NO AND ")
         StrSql.AppendLine(" R31.KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
         StrSql.AppendLine(" WHERE  ")
-        StrSql.AppendLine(SubMakeSql_Joken(SetWhereHeder))
+        StrSql.AppendLine(SubMakeSql_Joken(SetWhereHeader))
         StrSql.AppendLine(" R31.DEN_YMD <= '" & EscapeSqlStr(m_Joken.KijunYmd) & "' AND R31.KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
         StrSql.AppendLine(" GROUP BY  ")
         StrSql.AppendLine(" R31.HIN_CD,M2.MAX_DATA_NO ")
@@ -494,7 +494,7 @@ Module MDL_LZ11_001
         StrSql.AppendLine(" R31.SIR_LINE_NO=LT.MAX_LINE_NO AND ")
         StrSql.AppendLine(" R31.KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
         StrSql.AppendLine(" WHERE  ")
-        StrSql.AppendLine(SubMakeSql_Joken(SetWhereHeder))
+        StrSql.AppendLine(SubMakeSql_Joken(SetWhereHeader))
         ' These flags are tested only on the chosen latest line, and no earlier purchase is tried.
         ' If that line fails them, the product gets no row here and SubMakeSql_LotFl_Normal uses
         ' M52's SUR_ZAI_TNK / JUR_ZAI_TNK instead.
