@@ -343,7 +343,7 @@ Partial Public Class FRM_LZ12_001
     ''' <summary>
     ''' Draws outline and inside borders on a block; returns 0, or -255 after showing the error.
     ''' </summary>
-    Private Function SpdWriteKeisen(ByVal PI_Kei As Boolean, ByVal PI_TopRow As Integer, ByVal PI_LeftCol As Integer, ByVal PI_RowCount As Integer, ByVal PI_ColCoount As Integer, ByVal PI_LineTop As Boolean, ByVal PI_LineLeft As Boolean, ByVal PI_LineRight As Boolean, ByVal PI_LineBottom As Boolean) As Integer
+    Private Function SpdWriteKeisen(ByVal PI_Kei As Boolean, ByVal PI_TopRow As Integer, ByVal PI_LeftCol As Integer, ByVal PI_RowCount As Integer, ByVal PI_ColCount As Integer, ByVal PI_LineTop As Boolean, ByVal PI_LineLeft As Boolean, ByVal PI_LineRight As Boolean, ByVal PI_LineBottom As Boolean) As Integer
         SpdWriteKeisen = -255
 
         Dim sErrMsg As String = ""
@@ -357,7 +357,7 @@ Partial Public Class FRM_LZ12_001
             Dim vs1 As FarPoint.Win.Spread.SheetView = Me.spdMain.ActiveSheet
 
             ' CellRange takes a row count and a column count, not end positions.
-            Dim rng1 As FarPoint.Win.Spread.Model.CellRange = New FarPoint.Win.Spread.Model.CellRange(PI_TopRow, PI_LeftCol, PI_RowCount, PI_ColCoount)
+            Dim rng1 As FarPoint.Win.Spread.Model.CellRange = New FarPoint.Win.Spread.Model.CellRange(PI_TopRow, PI_LeftCol, PI_RowCount, PI_ColCount)
 
             With vs1
                 ' With PI_Kei, top and bottom become double lines; otherwise the top is thin and
