@@ -497,7 +497,7 @@ Bye_End:
     ''' <param name="PI_TopRow">先頭行位置</param>
     ''' <param name="PI_LeftCol">先頭列位置</param>
     ''' <param name="PI_RowCount">行数</param>
-    ''' <param name="PI_ColCoount">列数</param>
+    ''' <param name="PI_ColCount">列数</param>
     ''' <param name="PI_LineTop">上部に罫線を書くか</param>
     ''' <param name="PI_LineLeft">左部に罫線を書くか</param>
     ''' <param name="PI_LineRight">右部に罫線を書くか</param>
@@ -506,7 +506,7 @@ Bye_End:
     ''' <remarks></remarks>
     Private Function SpdWriteKeisen(ByVal PI_Kei As Boolean, _
         ByVal PI_TopRow As Integer, ByVal PI_LeftCol As Integer, _
-        ByVal PI_RowCount As Integer, ByVal PI_ColCoount As Integer, _
+        ByVal PI_RowCount As Integer, ByVal PI_ColCount As Integer, _
         ByVal PI_LineTop As Boolean, ByVal PI_LineLeft As Boolean, _
         ByVal PI_LineRight As Boolean, ByVal PI_LineBottom As Boolean) As Integer
 
@@ -522,7 +522,7 @@ Bye_End:
             With spdMain.ActiveSheet
                 ' CellRange takes a start row and column followed by a row count and column count,
                 ' not end positions.
-                Dim Range As New FarPoint.Win.Spread.Model.CellRange(PI_TopRow, PI_LeftCol, PI_RowCount, PI_ColCoount)
+                Dim Range As New FarPoint.Win.Spread.Model.CellRange(PI_TopRow, PI_LeftCol, PI_RowCount, PI_ColCount)
                 'Top
                 If PI_LineTop Then
                     ' Total rows use style 13 for their top and bottom edges. Detail rows use 1 on
