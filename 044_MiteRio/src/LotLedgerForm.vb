@@ -884,18 +884,18 @@ Public Class LotLedgerForm
             If PrintCommon(False, strRtn) < 0 Then
                 Exit Sub
             Else
-                Dim frmPrevew As FRM_COM01_Preview
-                frmPrevew = New FRM_COM01_Preview(C_XLS_SHEET_NM, gstrMyTmpDirNm & "\" & "LOT台帳", cpn)
+                Dim frmPreview As FRM_COM01_Preview
+                frmPreview = New FRM_COM01_Preview(C_XLS_SHEET_NM, gstrMyTmpDirNm & "\" & "LOT台帳", cpn)
                 ' This document name must match the one given to Report.Start in PrintData.
-                frmPrevew.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM))
+                frmPreview.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM))
                 If chkPreview.Checked Then
-                    frmPrevew.ShowDialog(Me)
+                    frmPreview.ShowDialog(Me)
                 Else
-                    frmPrevew.PrintDirect()
+                    frmPreview.PrintDirect()
                 End If
 
-                frmPrevew.Dispose()
-                frmPrevew = Nothing
+                frmPreview.Dispose()
+                frmPreview = Nothing
             End If
 
         Catch ex As Exception
@@ -993,14 +993,14 @@ Public Class LotLedgerForm
             Else
 
                 'エクセルファイル出力
-                Dim frmPrevew As FRM_COM01_Preview
-                frmPrevew = New FRM_COM01_Preview(C_XLS_SHEET_NM, strFilePath, "")
+                Dim frmPreview As FRM_COM01_Preview
+                frmPreview = New FRM_COM01_Preview(C_XLS_SHEET_NM, strFilePath, "")
                 Try
-                    frmPrevew.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM))
-                    frmPrevew.ExcelOutDirect()
+                    frmPreview.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM))
+                    frmPreview.ExcelOutDirect()
 
                 Finally
-                    frmPrevew.Dispose()
+                    frmPreview.Dispose()
                 End Try
             End If
 
