@@ -150,8 +150,8 @@ Partial Public Class FRM_C15_001
         Catch ex As Exception
             ' Frame 0 of a new stack trace is the current method, so the message names this class
             ' and method.
-            Dim CurMthod As Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
-            L_Msg = ex.Message + ControlChars.CrLf + ControlChars.CrLf + CurMthod.GetMethod().ReflectedType.ToString + ControlChars.CrLf + CurMthod.GetMethod().Name
+            Dim CurMethod As Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
+            L_Msg = ex.Message + ControlChars.CrLf + ControlChars.CrLf + CurMethod.GetMethod().ReflectedType.ToString + ControlChars.CrLf + CurMethod.GetMethod().Name
         Finally
             If L_Msg <> "" Then
                 MessageBox.Show(L_Msg, "運用設定", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -176,8 +176,8 @@ Partial Public Class FRM_C15_001
             FncShowItiran()
 
         Catch ex As Exception
-            Dim CurMthod As Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
-            L_Msg = ex.Message + ControlChars.CrLf + ControlChars.CrLf + CurMthod.GetMethod().ReflectedType.ToString + ControlChars.CrLf + CurMthod.GetMethod().Name
+            Dim CurMethod As Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
+            L_Msg = ex.Message + ControlChars.CrLf + ControlChars.CrLf + CurMethod.GetMethod().ReflectedType.ToString + ControlChars.CrLf + CurMethod.GetMethod().Name
         Finally
             If L_Msg <> "" Then
                 MessageBox.Show(L_Msg, "運用設定", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -255,8 +255,8 @@ Partial Public Class FRM_C15_001
             L_intRtn = 0
 
         Catch ex As Exception
-            Dim CurMthod As Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
-            L_Msg = ex.Message + ControlChars.CrLf + ControlChars.CrLf + CurMthod.GetMethod().ReflectedType.ToString + ControlChars.CrLf + CurMthod.GetMethod().Name
+            Dim CurMethod As Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
+            L_Msg = ex.Message + ControlChars.CrLf + ControlChars.CrLf + CurMethod.GetMethod().ReflectedType.ToString + ControlChars.CrLf + CurMethod.GetMethod().Name
         Finally
             If L_Msg <> "" Then
                 MessageBox.Show(L_Msg, "運用設定", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -307,8 +307,8 @@ Partial Public Class FRM_C15_001
             L_intRtn = 0
 
         Catch ex As Exception
-            Dim CurMthod As Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
-            L_Msg = ex.Message + ControlChars.CrLf + ControlChars.CrLf + CurMthod.GetMethod().ReflectedType.ToString + ControlChars.CrLf + CurMthod.GetMethod().Name
+            Dim CurMethod As Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
+            L_Msg = ex.Message + ControlChars.CrLf + ControlChars.CrLf + CurMethod.GetMethod().ReflectedType.ToString + ControlChars.CrLf + CurMethod.GetMethod().Name
         Finally
             If L_Msg <> "" Then
                 MessageBox.Show(L_Msg, "運用設定", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -358,8 +358,8 @@ Partial Public Class FRM_C15_001
             L_intRtn = 0
 
         Catch ex As Exception
-            Dim CurMthod As Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
-            PO_ErrMsg = ex.Message + ControlChars.CrLf + ControlChars.CrLf + CurMthod.GetMethod().ReflectedType.ToString + ControlChars.CrLf + CurMthod.GetMethod().Name
+            Dim CurMethod As Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
+            PO_ErrMsg = ex.Message + ControlChars.CrLf + ControlChars.CrLf + CurMethod.GetMethod().ReflectedType.ToString + ControlChars.CrLf + CurMethod.GetMethod().Name
         End Try
 
         Return L_intRtn
@@ -419,8 +419,8 @@ Partial Public Class FRM_C15_001
 
             'd.終了処理
         Catch ex As Exception
-            Dim CurMthod As Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
-            L_Msg = ex.Message + ControlChars.CrLf + ControlChars.CrLf + CurMthod.GetMethod().ReflectedType.ToString + ControlChars.CrLf + CurMthod.GetMethod().Name
+            Dim CurMethod As Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
+            L_Msg = ex.Message + ControlChars.CrLf + ControlChars.CrLf + CurMethod.GetMethod().ReflectedType.ToString + ControlChars.CrLf + CurMethod.GetMethod().Name
         Finally
             If L_Msg <> "" Then
                 MessageBox.Show(L_Msg, "運用設定", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
