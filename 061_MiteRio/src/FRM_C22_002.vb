@@ -141,12 +141,12 @@ Public Class FRM_C22_002
 
                         For i As Integer = 0 To .Koumoku_Mit.Count - 1
                             ' Tagに項目IDを格納する
-                            sht.Cells(i, 0).Tag = .Koumoku_Mit(i).ID
-                            sht.Cells(i, 0).Text = .Koumoku_Mit(i).JpnNm
+                            sht.Cells(i, enmCol.KoumokuNm).Tag = .Koumoku_Mit(i).ID
+                            sht.Cells(i, enmCol.KoumokuNm).Text = .Koumoku_Mit(i).JpnNm
 
                             ' Key is written as text and later parsed with CBool, so it must hold
                             ' a Boolean string.
-                            sht.Cells(i, 1).Text = .Koumoku_Mit(i).Key
+                            sht.Cells(i, enmCol.KeyFl).Text = .Koumoku_Mit(i).Key
                         Next
 
                     Case enmTaisyo.Jyu
@@ -154,9 +154,9 @@ Public Class FRM_C22_002
                             sht.Rows.Add(0, .Koumoku_Jyu.Count)
                         End If
                         For i As Integer = 0 To .Koumoku_Jyu.Count - 1
-                            sht.Cells(i, 0).Tag = .Koumoku_Jyu(i).ID
-                            sht.Cells(i, 0).Text = .Koumoku_Jyu(i).JpnNm
-                            sht.Cells(i, 1).Text = .Koumoku_Jyu(i).Key
+                            sht.Cells(i, enmCol.KoumokuNm).Tag = .Koumoku_Jyu(i).ID
+                            sht.Cells(i, enmCol.KoumokuNm).Text = .Koumoku_Jyu(i).JpnNm
+                            sht.Cells(i, enmCol.KeyFl).Text = .Koumoku_Jyu(i).Key
                         Next
 
                     Case enmTaisyo.Uri
@@ -164,9 +164,9 @@ Public Class FRM_C22_002
                             sht.Rows.Add(0, .Koumoku_Uri.Count)
                         End If
                         For i As Integer = 0 To .Koumoku_Uri.Count - 1
-                            sht.Cells(i, 0).Tag = .Koumoku_Uri(i).ID
-                            sht.Cells(i, 0).Text = .Koumoku_Uri(i).JpnNm
-                            sht.Cells(i, 1).Text = .Koumoku_Uri(i).Key
+                            sht.Cells(i, enmCol.KoumokuNm).Tag = .Koumoku_Uri(i).ID
+                            sht.Cells(i, enmCol.KoumokuNm).Text = .Koumoku_Uri(i).JpnNm
+                            sht.Cells(i, enmCol.KeyFl).Text = .Koumoku_Uri(i).Key
                         Next
 
                     Case enmTaisyo.Htu
@@ -174,9 +174,9 @@ Public Class FRM_C22_002
                             sht.Rows.Add(0, .Koumoku_Htu.Count)
                         End If
                         For i As Integer = 0 To .Koumoku_Htu.Count - 1
-                            sht.Cells(i, 0).Tag = .Koumoku_Htu(i).ID
-                            sht.Cells(i, 0).Text = .Koumoku_Htu(i).JpnNm
-                            sht.Cells(i, 1).Text = .Koumoku_Htu(i).Key
+                            sht.Cells(i, enmCol.KoumokuNm).Tag = .Koumoku_Htu(i).ID
+                            sht.Cells(i, enmCol.KoumokuNm).Text = .Koumoku_Htu(i).JpnNm
+                            sht.Cells(i, enmCol.KeyFl).Text = .Koumoku_Htu(i).Key
                         Next
 
                     Case enmTaisyo.Sir
@@ -184,9 +184,9 @@ Public Class FRM_C22_002
                             sht.Rows.Add(0, .Koumoku_Sir.Count)
                         End If
                         For i As Integer = 0 To .Koumoku_Sir.Count - 1
-                            sht.Cells(i, 0).Tag = .Koumoku_Sir(i).ID
-                            sht.Cells(i, 0).Text = .Koumoku_Sir(i).JpnNm
-                            sht.Cells(i, 1).Text = .Koumoku_Sir(i).Key
+                            sht.Cells(i, enmCol.KoumokuNm).Tag = .Koumoku_Sir(i).ID
+                            sht.Cells(i, enmCol.KoumokuNm).Text = .Koumoku_Sir(i).JpnNm
+                            sht.Cells(i, enmCol.KeyFl).Text = .Koumoku_Sir(i).Key
                         Next
 
                     Case enmTaisyo.Nyk
@@ -194,9 +194,9 @@ Public Class FRM_C22_002
                             sht.Rows.Add(0, .Koumoku_Nyk.Count)
                         End If
                         For i As Integer = 0 To .Koumoku_Nyk.Count - 1
-                            sht.Cells(i, 0).Tag = .Koumoku_Nyk(i).ID
-                            sht.Cells(i, 0).Text = .Koumoku_Nyk(i).JpnNm
-                            sht.Cells(i, 1).Text = .Koumoku_Nyk(i).Key
+                            sht.Cells(i, enmCol.KoumokuNm).Tag = .Koumoku_Nyk(i).ID
+                            sht.Cells(i, enmCol.KoumokuNm).Text = .Koumoku_Nyk(i).JpnNm
+                            sht.Cells(i, enmCol.KeyFl).Text = .Koumoku_Nyk(i).Key
                         Next
 
                     Case enmTaisyo.Sha
@@ -204,9 +204,9 @@ Public Class FRM_C22_002
                             sht.Rows.Add(0, .Koumoku_Sha.Count)
                         End If
                         For i As Integer = 0 To .Koumoku_Sha.Count - 1
-                            sht.Cells(i, 0).Tag = .Koumoku_Sha(i).ID
-                            sht.Cells(i, 0).Text = .Koumoku_Sha(i).JpnNm
-                            sht.Cells(i, 1).Text = .Koumoku_Sha(i).Key
+                            sht.Cells(i, enmCol.KoumokuNm).Tag = .Koumoku_Sha(i).ID
+                            sht.Cells(i, enmCol.KoumokuNm).Text = .Koumoku_Sha(i).JpnNm
+                            sht.Cells(i, enmCol.KeyFl).Text = .Koumoku_Sha(i).Key
                         Next
 
                 End Select
