@@ -136,7 +136,7 @@ Public Class FRM_C22_003
             ' The designer sets Tag to "" on every label, so ToString never meets Nothing on these
             ' controls.
             m_koumokuID = CType(sender, Windows.Forms.Control).Tag.ToString()
-            m_koumokuNm = CType(CType(sender, Windows.Forms.Control).Text, String)
+            m_koumokuNm = CType(sender, Windows.Forms.Control).Text
 
             ' Leaves through Finally, which has nothing to show here, and continues to the
             ' DialogResult assignment below.
