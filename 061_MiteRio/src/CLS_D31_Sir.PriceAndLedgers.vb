@@ -19,7 +19,7 @@ Partial Public Class CLS_D31_Sir
 
         Try
 
-            PO_ErrMsg = CStr("")
+            PO_ErrMsg = ""
             Dim LR_Com01Err As Com01Def.Com01Err
 
             Dim strSql As String
@@ -103,7 +103,7 @@ PROC_ERR:
 
         Try
 
-            PO_ErrMsg = CStr("")
+            PO_ErrMsg = ""
             sb.Length = 0
             sb.AppendLine("INSERT INTO R21_SIRSHA (")
             sb.AppendLine(" KAISYA_CD, ")
@@ -269,7 +269,7 @@ PROC_ERR:
 
         Try
 
-            PO_ErrMsg = CStr("")
+            PO_ErrMsg = ""
             Dim LR_Com01Err As Com01Def.Com01Err
 
             Dim strSql As String
@@ -333,7 +333,7 @@ PROC_ERR:
 
         Try
 
-            PO_ErrMsg = CStr("")
+            PO_ErrMsg = ""
             Dim LR_Com01Err As Com01Def.Com01Err
 
             Dim strSql As String
@@ -449,7 +449,7 @@ PROC_ERR:
 
         Try
 
-            PO_ErrMsg = CStr("")
+            PO_ErrMsg = ""
             Dim LR_Com01Err As Com01Def.Com01Err
 
             Dim strSql As String
