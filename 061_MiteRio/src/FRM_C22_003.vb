@@ -117,7 +117,7 @@ Public Class FRM_C22_003
     ''' is made visible only together with its Tag in SetLabelIdCd. The designer's "No.n" texts on
     ''' lblHd1_x are never seen unless a Case overwrites them.
     ''' </summary>
-    Private Sub Label2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblHd5_7.Click, lblHd5_6.Click, lblHd5_5.Click, lblHd5_4.Click, lblHd5_3.Click, lblHd5_2.Click, _
+    Private Sub lblKoumoku_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblHd5_7.Click, lblHd5_6.Click, lblHd5_5.Click, lblHd5_4.Click, lblHd5_3.Click, lblHd5_2.Click, _
             lblHd5_1.Click, lblHd4_7.Click, lblHd4_6.Click, lblHd4_5.Click, lblHd4_4.Click, _
             lblHd4_3.Click, lblHd4_2.Click, lblHd4_1.Click, lblHd3_7.Click, lblHd3_6.Click, lblHd3_5.Click, _
             lblHd3_4.Click, lblHd3_3.Click, lblHd3_2.Click, lblHd3_1.Click, lblHd2_7.Click, lblHd2_6.Click, _
