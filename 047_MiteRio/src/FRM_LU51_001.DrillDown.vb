@@ -23,7 +23,7 @@ Partial Public Class FRM_LU51_001
 
         Try
 
-            Dim C As FarPoint.Win.Spread.SheetView = spdMain.ActiveSheet
+            Dim sht As FarPoint.Win.Spread.SheetView = spdMain.ActiveSheet
             Dim row As DataRow()
             Dim maxRow As Integer
 
@@ -42,26 +42,26 @@ Partial Public Class FRM_LU51_001
             End If
 
             '_____スプレッドの行数取得
-            maxRow = C.RowCount
+            maxRow = sht.RowCount
 
             '_____スプレッドの明細行数不足の場合、追加する
-            r = PI_firstSpdRow + 1 + row.Length - C.RowCount
+            r = PI_firstSpdRow + 1 + row.Length - sht.RowCount
             If r > 0 Then
-                C.AddRows(C.RowCount, r)            '_____行追加
-                C.Cells(maxRow, 0, C.RowCount - 1, C.ColumnCount - 1).StyleName = C_STYLENAME_TEXT
+                sht.AddRows(sht.RowCount, r)            '_____行追加
+                sht.Cells(maxRow, 0, sht.RowCount - 1, sht.ColumnCount - 1).StyleName = C_STYLENAME_TEXT
 
             End If
             Dim rowNo As Integer
             For i As Integer = 0 To row.Length - 1
                 rowNo = PI_firstSpdRow + 1 + i
-                C.Cells(rowNo, 19).StyleName = C_STYLENAME_TEXT_RIGHT
-                C.Cells(rowNo, 16).StyleName = C_STYLENAME_SUR
-                C.Cells(rowNo, 17).StyleName = C_STYLENAME_JUR
-                C.Cells(rowNo, 20).StyleName = C_STYLENAME_KIN
+                sht.Cells(rowNo, 19).StyleName = C_STYLENAME_TEXT_RIGHT
+                sht.Cells(rowNo, 16).StyleName = C_STYLENAME_SUR
+                sht.Cells(rowNo, 17).StyleName = C_STYLENAME_JUR
+                sht.Cells(rowNo, 20).StyleName = C_STYLENAME_KIN
                 ' Columns 1 and 2 hold the slip type code and slip number. The double-click
                 ' handler reads them to choose the entry program and the slip to open.
-                C.Cells(rowNo, 1).Value = CStr(row(i)("DEN_BNR_CD"))
-                C.Cells(rowNo, 2).Value = CStr(row(i)("DATA_NO"))
+                sht.Cells(rowNo, 1).Value = CStr(row(i)("DEN_BNR_CD"))
+                sht.Cells(rowNo, 2).Value = CStr(row(i)("DATA_NO"))
                 Dim s As String = ""
                 ' Codes other than these five leave the type column blank.
                 Select Case CStr(row(i)("DEN_BNR_CD"))
@@ -76,29 +76,29 @@ Partial Public Class FRM_LU51_001
                     Case "K"
                         s = "加工"
                 End Select
-                C.Cells(rowNo, 11).Value = s
-                C.Cells(rowNo, 12).Text = Com06.Com06_DayFmt(CStr(row(i)("SIR_YMD")))
-                C.Cells(rowNo, C_DSN_COLS_SUM).Value = CStr(row(i)("SIRSK_RM"))
-                C.Cells(rowNo, C_DSN_COLS_SUM_LINE_NO).Value = CStr(row(i)("HIN_NM1"))
-                C.Cells(rowNo, 15).Value = CStr(row(i)("HIN_SYU_RM"))
-                C.Cells(rowNo, 16).Value = CDec(row(i)("INSU"))
-                C.Cells(rowNo, 17).Value = CDec(row(i)("JUR"))
-                C.Cells(rowNo, 18).Value = CStr(row(i)("G_TANKA_KBN"))
+                sht.Cells(rowNo, 11).Value = s
+                sht.Cells(rowNo, 12).Text = Com06.Com06_DayFmt(CStr(row(i)("SIR_YMD")))
+                sht.Cells(rowNo, C_DSN_COLS_SUM).Value = CStr(row(i)("SIRSK_RM"))
+                sht.Cells(rowNo, C_DSN_COLS_SUM_LINE_NO).Value = CStr(row(i)("HIN_NM1"))
+                sht.Cells(rowNo, 15).Value = CStr(row(i)("HIN_SYU_RM"))
+                sht.Cells(rowNo, 16).Value = CDec(row(i)("INSU"))
+                sht.Cells(rowNo, 17).Value = CDec(row(i)("JUR"))
+                sht.Cells(rowNo, 18).Value = CStr(row(i)("G_TANKA_KBN"))
                 ' TAX_PROC_FL 2 only adds a leading "*" to the unit price; the amount column shows
                 ' ZEIOFF either way.
                 If CInt(row(i)("TAX_PROC_FL")) = 2 Then
-                    C.Cells(rowNo, 19).Text = "*" & Format(CDec(row(i)("TANKA")), gstrFmtTankaSyosuDisp)
+                    sht.Cells(rowNo, 19).Text = "*" & Format(CDec(row(i)("TANKA")), gstrFmtTankaSyosuDisp)
                 Else
-                    C.Cells(rowNo, 19).Text = Format(CDec(row(i)("TANKA")), gstrFmtTankaSyosuDisp)
+                    sht.Cells(rowNo, 19).Text = Format(CDec(row(i)("TANKA")), gstrFmtTankaSyosuDisp)
                 End If
 
-                C.Cells(rowNo, 20).Value = CDec(row(i)("ZEIOFF"))
+                sht.Cells(rowNo, 20).Value = CDec(row(i)("ZEIOFF"))
                 ' Nothing here resets the running per-order cost, so m_KeiJyuNo must be cleared
                 ' between orders for a subtotal row to cover only one order.
                 m_KeiJyuNo.SirKin += CDec(row(i)("ZEIOFF"))
             Next
 
-            C = Nothing
+            sht = Nothing
 
             If r < 0 Then
                 r = 0
@@ -145,44 +145,44 @@ Partial Public Class FRM_LU51_001
                 wKeiSet = m_KeiJyuNo
             End If
 
-            Dim C As FarPoint.Win.Spread.SheetView = spdMain.ActiveSheet
+            Dim sht As FarPoint.Win.Spread.SheetView = spdMain.ActiveSheet
             ' Always appends at the bottom, so a subtotal must be written after that order's
             ' detail rows.
-            C.AddRows(C.RowCount, 1)            '_____行追加
-            KeiFirstRow = C.RowCount - 1
+            sht.AddRows(sht.RowCount, 1)            '_____行追加
+            KeiFirstRow = sht.RowCount - 1
             '_____色を設定する
             If PI_All Then
-                C.Rows(KeiFirstRow).BackColor = gcolorGokeiBack
+                sht.Rows(KeiFirstRow).BackColor = gcolorGokeiBack
             Else
-                C.Rows(KeiFirstRow).BackColor = gcolorLightBlue
+                sht.Rows(KeiFirstRow).BackColor = gcolorLightBlue
             End If
 
-            C.Cells(KeiFirstRow, 0, KeiFirstRow, C.ColumnCount - 1).StyleName = C_STYLENAME_TEXT
+            sht.Cells(KeiFirstRow, 0, KeiFirstRow, sht.ColumnCount - 1).StyleName = C_STYLENAME_TEXT
 
-            C.Cells(KeiFirstRow, 10).StyleName = C_STYLENAME_KIN
+            sht.Cells(KeiFirstRow, 10).StyleName = C_STYLENAME_KIN
 
-            C.Cells(KeiFirstRow, 20).StyleName = C_STYLENAME_KIN
+            sht.Cells(KeiFirstRow, 20).StyleName = C_STYLENAME_KIN
 
             ' Column 3 marks the row kind: 2 for the grand total, 1 for an order subtotal.
             If PI_All = True Then                           '総合計の場合
-                C.Cells(KeiFirstRow, 3).Value = 2
-                C.Cells(KeiFirstRow, 4).Value = "総合計"
+                sht.Cells(KeiFirstRow, 3).Value = 2
+                sht.Cells(KeiFirstRow, 4).Value = "総合計"
             Else                                            '受注NO計の場合
-                C.Cells(KeiFirstRow, 3).Value = 1
+                sht.Cells(KeiFirstRow, 3).Value = 1
             End If
             ' The rate is computed only when JyuKin is nonzero, to avoid dividing by zero. With
             ' JyuKin 1200 and SirKin 1000 the profit is 200 and the rate 16.66… is rounded down to
             ' one decimal, 16.6.
             If wKeiSet.JyuKin <> 0 Then
-                C.Cells(KeiFirstRow, 5).Text = "粗利　" & String.Format("{0:#,##0}", wKeiSet.JyuKin - wKeiSet.SirKin) & _
+                sht.Cells(KeiFirstRow, 5).Text = "粗利　" & String.Format("{0:#,##0}", wKeiSet.JyuKin - wKeiSet.SirKin) & _
                                           "  率 " & COM07_RoundDecimal(((wKeiSet.JyuKin - wKeiSet.SirKin) / wKeiSet.JyuKin) * 100, 1, Com07.Com07_RoundKbn.Down, False) & "%"
             Else
-                C.Cells(KeiFirstRow, 5).Text = "粗利　" & String.Format("{0:#,##0}", wKeiSet.JyuKin - wKeiSet.SirKin)
+                sht.Cells(KeiFirstRow, 5).Text = "粗利　" & String.Format("{0:#,##0}", wKeiSet.JyuKin - wKeiSet.SirKin)
             End If
-            C.Cells(KeiFirstRow, 10).Value = wKeiSet.JyuKin
-            C.Cells(KeiFirstRow, 20).Value = wKeiSet.SirKin
+            sht.Cells(KeiFirstRow, 10).Value = wKeiSet.JyuKin
+            sht.Cells(KeiFirstRow, 20).Value = wKeiSet.SirKin
 
-            C = Nothing
+            sht = Nothing
 
             nRtn = 0
 
@@ -219,7 +219,7 @@ Partial Public Class FRM_LU51_001
 
         Try
 
-            Dim C As FarPoint.Win.Spread.SheetView = spdMain.ActiveSheet
+            Dim sht As FarPoint.Win.Spread.SheetView = spdMain.ActiveSheet
 
             '-----罫線の内外線・上下左右を設定し直す (外枠)
 
@@ -228,7 +228,7 @@ Partial Public Class FRM_LU51_001
                             PI_TopRow, _
                             0, _
                             PI_RowCount, _
-                            C.ColumnCount _
+                            sht.ColumnCount _
                             )
 
             lside = New FarPoint.Win.ComplexBorderSide(CType(6, FarPoint.Win.ComplexBorderSideStyle))
@@ -236,7 +236,7 @@ Partial Public Class FRM_LU51_001
             bside = New FarPoint.Win.ComplexBorderSide(CType(6, FarPoint.Win.ComplexBorderSideStyle))
 
             ' The top side is Nothing, so the outline draws only the left, right and bottom edges.
-            C.SetOutlineBorder(cr, _
+            sht.SetOutlineBorder(cr, _
                         New FarPoint.Win.ComplexBorder( _
                             lside, _
                             tside, _
@@ -247,14 +247,14 @@ Partial Public Class FRM_LU51_001
 
             ' Only the left side of the inside border is set, which gives thin lines between
             ' columns and none between rows.
-            C.SetInsideBorder(cr, _
+            sht.SetInsideBorder(cr, _
                             New FarPoint.Win.ComplexBorder( _
                                 hside, _
                                 Nothing, _
                                 Nothing, _
                                 Nothing))
 
-            C = Nothing
+            sht = Nothing
             nRtn = 0
 
         Catch ex As Exception
