@@ -650,7 +650,7 @@ Public Class FRM_DL03_001
                     .Cells(i, 4).Text = dr("HIN_NM1").ToString
                     '寸法
                     Dim sun(2) As Decimal
-                    Dim sunpuTemp As String = ""
+                    Dim sunpouMoji As String = ""
                     sun(0) = dr("SUNPOU_1")          '寸法1
                     sun(1) = dr("SUNPOU_2")          '寸法2
                     sun(2) = dr("SUNPOU_3")          '寸法3
@@ -659,17 +659,17 @@ Public Class FRM_DL03_001
                     ' Decimal's own text while the label uses Formt_DecToString and "*" without
                     ' spaces, so the two can differ.
                     For cntr As Integer = 0 To 2     '寸法を連結して表示
-                        If sunpuTemp <> "" Then
+                        If sunpouMoji <> "" Then
                             If sun(cntr) <> 0 Then
-                                sunpuTemp &= " * " & sun(cntr)
+                                sunpouMoji &= " * " & sun(cntr)
                             End If
                         Else
                             If sun(cntr) <> 0 Then
-                                sunpuTemp &= sun(cntr)
+                                sunpouMoji &= sun(cntr)
                             End If
                         End If
                     Next
-                    .Cells(i, 5).Text = sunpuTemp
+                    .Cells(i, 5).Text = sunpouMoji
                     ' Length uses the same setting and two decimals as the label's L= text.
                     .Cells(i, 6).Text = Formt_DecToString(dr("NAGASA"), m_Joken.SunpouInjiDecZero, 2)
                     .Cells(i, 7).Text = dr("INPMAN_RM").ToString
@@ -968,26 +968,26 @@ Public Class FRM_DL03_001
                 bpacDoc.GetObject("ob_TOKSK_TNO").Text = CStr(m_dtPrintOn.Rows(i).Item("TOKSK_TNO")).Trim
                 '寸法
                 Dim sun(2) As Decimal
-                Dim sunpuTemp As String = ""
+                Dim sunpouMoji As String = ""
                 sun(0) = m_dtPrintOn.Rows(i).Item("SUNPOU_1")          '寸法1(価格算出寸法)
                 sun(1) = m_dtPrintOn.Rows(i).Item("SUNPOU_2")          '寸法2
                 sun(2) = m_dtPrintOn.Rows(i).Item("SUNPOU_3")         '寸法3
                 ' Same skipping rule as ShowData, but with no spaces: 30, 0, 5 prints the two
                 ' formatted values joined by one "*".
                 For cntr As Integer = 0 To 2                           '寸法迄連結して表示
-                    If sunpuTemp <> "" Then
+                    If sunpouMoji <> "" Then
                         If sun(cntr) <> 0 Then
-                            sunpuTemp &= "*" & Formt_DecToString(sun(cntr), m_Joken.SunpouInjiDecZero, 2)
+                            sunpouMoji &= "*" & Formt_DecToString(sun(cntr), m_Joken.SunpouInjiDecZero, 2)
                         End If
                     Else
                         If sun(cntr) <> 0 Then
-                            sunpuTemp &= Formt_DecToString(sun(cntr), m_Joken.SunpouInjiDecZero, 2)
+                            sunpouMoji &= Formt_DecToString(sun(cntr), m_Joken.SunpouInjiDecZero, 2)
                         End If
                     End If
                 Next
                 ' Name, spec and sizes are joined by single spaces, so an empty KIKAKU leaves two
                 ' spaces in a row.
-                bpacDoc.GetObject("ob_HIN_NM_UNPOU").Text = CStr(m_dtPrintOn.Rows(i).Item("HIN_NM1")).Trim & " " & CStr(m_dtPrintOn.Rows(i).Item("KIKAKU")).Trim & " " & sunpuTemp
+                bpacDoc.GetObject("ob_HIN_NM_UNPOU").Text = CStr(m_dtPrintOn.Rows(i).Item("HIN_NM1")).Trim & " " & CStr(m_dtPrintOn.Rows(i).Item("KIKAKU")).Trim & " " & sunpouMoji
                 ' A zero length prints nothing rather than "L=0".
                 If CDec(m_dtPrintOn.Rows(i).Item("NAGASA")) <> 0 Then
                     bpacDoc.GetObject("ob_NAGASA").Text = "L=" & Formt_DecToString(m_dtPrintOn.Rows(i).Item("NAGASA"), m_Joken.SunpouInjiDecZero, 2)
