@@ -431,7 +431,7 @@ Public Class FRM_D53_003
         End Try
     End Sub
 
-    Private Sub txtJyuNoFr_Validated(sender As Object, e As EventArgs) Handles txtJyuNo.Validated
+    Private Sub txtJyuNo_Validated(sender As Object, e As EventArgs) Handles txtJyuNo.Validated
         ' Modified is read before the padded text is written back, so only the user's edit decides
         ' whether to search.
         Dim w_bModified As Boolean = txtJyuNo.Modified
