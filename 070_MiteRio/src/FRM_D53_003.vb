@@ -452,7 +452,7 @@ Public Class FRM_D53_003
     ''' Shared Validated handler for the filter boxes. Modified is read and cleared together, so
     ''' each edit starts exactly one search and leaving an unchanged box starts none.
     ''' </summary>
-    Private Sub txtCtl_Validating(sender As Object, e As EventArgs) Handles txtHinCd.Validated, txtSirskCd.Validated, txtKikaku_Like.Validated, txtHinNm_Like.Validated, txtHinBnrCd3.Validated, txtHinBnrCd2.Validated, txtHinBnrCd1.Validated
+    Private Sub txtCtl_Validated(sender As Object, e As EventArgs) Handles txtHinCd.Validated, txtSirskCd.Validated, txtKikaku_Like.Validated, txtHinNm_Like.Validated, txtHinBnrCd3.Validated, txtHinBnrCd2.Validated, txtHinBnrCd1.Validated
         Dim w_strErrMsg As String = ""
         Dim w_bModified As Boolean = False
         Try
