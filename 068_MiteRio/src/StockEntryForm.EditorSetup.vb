@@ -224,7 +224,7 @@ Partial Public Class StockEntryForm
         Dim sFldName As Integer
         Dim sFldDan As Integer
         Dim sMaxDan As Integer
-        Dim CellLock As Boolean
+        Dim CellEditable As Boolean
         Dim Tmp As String
 
         Dim msg As String
@@ -249,7 +249,7 @@ Partial Public Class StockEntryForm
             End If
 
             Call SpdComm2.GetSpdFldIdx(m_SpdInfo, m_curRow, m_curCol, sFldName, sFldDan)
-            CellLock = SpdComm.GetCellState_Editable(spd1_Main, m_curRow, m_curCol)
+            CellEditable = SpdComm.GetCellState_Editable(spd1_Main, m_curRow, m_curCol)
 
 
             ' This is the first row of the record that holds the cell, because each record spans
@@ -267,7 +267,7 @@ Partial Public Class StockEntryForm
 
 
                 Case 1
-                    If CellLock = True Then
+                    If CellEditable = True Then
                         m_curEditor = cboEditor_Denku
                     End If
 
@@ -282,7 +282,7 @@ Partial Public Class StockEntryForm
 
                         ' The code box is shown for field 4 even when the cell is locked, but it
                         ' is then read-only with no side button.
-                        If CellLock = True Then
+                        If CellEditable = True Then
                             .SideButtons(0).Visible = ButtonVisibility.ShowAlways              '入力支援ボタン表示
                             .ReadOnly = False
                         Else
@@ -300,7 +300,7 @@ Partial Public Class StockEntryForm
                     '
                     m_curEditor = txtEditorStr_Cd
                 Case 5
-                    If CellLock = True Then
+                    If CellEditable = True Then
                         With txtEditorStr_Nm
                             .MaxLength = 40
                             .Format = ""
@@ -320,7 +320,7 @@ Partial Public Class StockEntryForm
                     End If
 
                 Case 6
-                    If CellLock = True Then
+                    If CellEditable = True Then
                         With txtEditorStr_Nm
                             .MaxLength = 20
                             .Format = ""
@@ -338,14 +338,14 @@ Partial Public Class StockEntryForm
                     sLotFl = CType(SpdComm.GetCellValue_Integer(spd1_Main, sMaxDan + m_SpdInfo.Fld(48).Dan, m_SpdInfo.Fld(48).Retu), FKDef.genmLotFl)
                     ' The lot editor is used only when field 12 is valid and displayed in this
                     ' layout. It takes at most 4 characters with IME off.
-                    If CellLock = True AndAlso m_SpdInfo.Fld(12).IsYuko AndAlso m_SpdInfo.Fld(12).IsDisp Then
+                    If CellEditable = True AndAlso m_SpdInfo.Fld(12).IsYuko AndAlso m_SpdInfo.Fld(12).IsDisp Then
                         With txtEditorStr_Nm
                             .MaxLength = 4
                             .ContentAlignment = ContentAlignment.MiddleLeft
                             .AllowSpace = AllowSpace.None
                             .Format = ""
                             .ImeMode = ImeMode.Disable
-                            If sLotFl = FKDef.genmLotFl.LOT AndAlso Not CellLock Then
+                            If sLotFl = FKDef.genmLotFl.LOT AndAlso Not CellEditable Then
                                 .SideButtons(0).Visible = ButtonVisibility.NotShown  '入力支援ボタン非表示
                             Else
                                 .SideButtons(0).Visible = ButtonVisibility.ShowAlways
@@ -356,7 +356,7 @@ Partial Public Class StockEntryForm
                         m_curEditor = txtEditorStr_Nm
                     End If
                 Case 2
-                    If CellLock = True AndAlso m_SpdInfo.Fld(2).IsYuko AndAlso m_SpdInfo.Fld(2).IsDisp Then
+                    If CellEditable = True AndAlso m_SpdInfo.Fld(2).IsYuko AndAlso m_SpdInfo.Fld(2).IsDisp Then
                         With txtEditorStr_Cd
                             .MaxLength = 12   'MAX文字数設定
                             .ContentAlignment = ContentAlignment.MiddleLeft '文字の配置設定
@@ -375,12 +375,12 @@ Partial Public Class StockEntryForm
 
                 Case 16
                     '入力可能なCombobox
-                    If CellLock = True Then
+                    If CellEditable = True Then
                         cboEditor_Tani.ImeMode = ImeMode.Hiragana            '文字種の制限
                         m_curEditor = cboEditor_Tani
                     End If
                 Case 15
-                    If CellLock = True Then
+                    If CellEditable = True Then
                         With txtEditorNum
                             ' Quantity-type fields allow 7 integer digits, up to ±9,999,999. The
                             ' decimal places come from the shared FK01 settings.
@@ -396,7 +396,7 @@ Partial Public Class StockEntryForm
 
                     End If
                 Case 17
-                    If CellLock = True Then
+                    If CellEditable = True Then
                         With txtEditorNum
                             .orgMinValue = -9999999D
                             .orgMaxValue = 9999999D
@@ -410,7 +410,7 @@ Partial Public Class StockEntryForm
 
                     End If
                 Case 18
-                    If CellLock = True Then
+                    If CellEditable = True Then
                         With txtEditorNum
                             .orgMinValue = -9999999D
                             .orgMaxValue = 9999999D
@@ -424,7 +424,7 @@ Partial Public Class StockEntryForm
                     End If
 
                 Case 14
-                    If CellLock = True Then
+                    If CellEditable = True Then
                         With txtEditorStr_Nm
                             ' This field takes one alphanumeric character with no spaces,
                             ' centered.
@@ -440,7 +440,7 @@ Partial Public Class StockEntryForm
                     End If
 
                 Case 20      '単価
-                    If CellLock = True Then
+                    If CellEditable = True Then
                         With txtEditorNum
                             ' The unit price allows 9 integer digits, up to ±999,999,999.
                             .orgMinValue = -999999999D
@@ -454,7 +454,7 @@ Partial Public Class StockEntryForm
                         m_curEditor = txtEditorNum
                     End If
                 Case 21   '金額
-                    If CellLock = True Then
+                    If CellEditable = True Then
                         With txtEditorNum
                             ' The amount takes whole numbers only, with 10 integer digits. The
                             ' upper limit is 9,999,999,999 but the lower limit is -999,999,999.
@@ -469,7 +469,7 @@ Partial Public Class StockEntryForm
 
                     End If
                 Case 22
-                    If CellLock = True Then
+                    If CellEditable = True Then
                         With txtEditorStr_Nm
                             .MaxLength = 40
                             .Format = ""
@@ -482,7 +482,7 @@ Partial Public Class StockEntryForm
                         m_curEditor = txtEditorStr_Nm
                     End If
                 Case 23
-                    If CellLock = True Then
+                    If CellEditable = True Then
                         With txtEditorStr_Nm
                             .MaxLength = 20
                             .Format = ""
@@ -496,7 +496,7 @@ Partial Public Class StockEntryForm
 
                     End If
                 Case 24
-                    If CellLock = True Then
+                    If CellEditable = True Then
                         With txtEditorStr_Cd
                             .MaxLength = 9                                  'MAX文字数設定
                             .ContentAlignment = ContentAlignment.MiddleRight '文字の配置設定
@@ -514,12 +514,12 @@ Partial Public Class StockEntryForm
                     End If
 
                 Case 27
-                    If CellLock = True Then
+                    If CellEditable = True Then
                         m_curEditor = cboEditor_Hinsyu
                     End If
                 Case 7, 8, 9, 10
 
-                    If CellLock = True Then
+                    If CellEditable = True Then
                         With txtEditorNum
                             ' A minimum of 0 excludes negatives. The range is 0 to 999,999.99 with
                             ' 6 integer digits and 2 decimals.
@@ -535,7 +535,7 @@ Partial Public Class StockEntryForm
                         m_curEditor = txtEditorNum
                     End If
                 Case 11
-                    If CellLock = True Then
+                    If CellEditable = True Then
                         With txtEditorNum
                             ' This field uses the same range as fields 7 to 10 but allows 6
                             ' decimals.
