@@ -225,7 +225,7 @@ Partial Public Class StockEntryForm
         Dim sFldDan As Integer
         Dim sMaxDan As Integer
         Dim CellEditable As Boolean
-        Dim Tmp As String
+        Dim sDenkuCd As String
 
         Dim msg As String
         msg = ""
@@ -258,10 +258,10 @@ Partial Public Class StockEntryForm
             ' 0, Mod throws and the catch below shows the message.
             sMaxDan = m_curRow - (m_curRow Mod m_SpdInfo.DanSuu)
 
-            Tmp = ""
+            sDenkuCd = ""
             ' This is the slip code of the same record. The value "790" turns on the side button
             ' for field 5.
-            Tmp = SpdComm.GetCellValue_String(spd1_Main, sMaxDan + m_SpdInfo.Fld(31).Dan, m_SpdInfo.Fld(31).Retu)
+            sDenkuCd = SpdComm.GetCellValue_String(spd1_Main, sMaxDan + m_SpdInfo.Fld(31).Dan, m_SpdInfo.Fld(31).Retu)
 
             Select Case sFldName
 
@@ -308,7 +308,7 @@ Partial Public Class StockEntryForm
                             .ImeMode = ImeMode.Hiragana
                             .ContentAlignment = ContentAlignment.MiddleLeft
                             ' The name field shows its side button only for slip code "790".
-                            If Tmp = "790" Then
+                            If sDenkuCd = "790" Then
                                 .SideButtons(0).Visible = ButtonVisibility.ShowAlways
                             Else
                                 .SideButtons(0).Visible = ButtonVisibility.NotShown  '入力支援ボタン非表示
