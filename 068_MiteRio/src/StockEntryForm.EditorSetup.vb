@@ -596,7 +596,7 @@ Partial Public Class StockEntryForm
         Dim sDenkuIdx As Integer                   '伝区
         Dim sHinsyu As String                      '品種
 
-        Dim sStok As String
+        Dim sDenkuCd As String
 
         Dim Kng As Decimal
 
@@ -616,8 +616,8 @@ Partial Public Class StockEntryForm
 
             ' The slip code of the record selects the 伝区 master row, whose sign settings decide
             ' the sign rule below.
-            sStok = SpdComm.GetCellValue_String(spd1_Main, sFldDan + m_SpdInfo.Fld(31).Dan, m_SpdInfo.Fld(31).Retu)
-            sDenkuIdx = FK07.FK07_GetDenkuIdx(m_Denku, sStok)
+            sDenkuCd = SpdComm.GetCellValue_String(spd1_Main, sFldDan + m_SpdInfo.Fld(31).Dan, m_SpdInfo.Fld(31).Retu)
+            sDenkuIdx = FK07.FK07_GetDenkuIdx(m_Denku, sDenkuCd)
 
             Select Case TypeName(m_curEditor)
                 Case "Ctl_GcColorText"
@@ -642,7 +642,7 @@ Partial Public Class StockEntryForm
 
                             ' For slip code "713" no sign rule is applied, and the sign stays
                             ' Both.
-                            If sStok <> "713" Then
+                            If sDenkuCd <> "713" Then
                                 ' Only negatives are allowed when the 伝区 quantity sign is -1 and
                                 ' the current value is zero or below. Otherwise both signs are
                                 ' allowed.
@@ -662,7 +662,7 @@ Partial Public Class StockEntryForm
                                 sFugou = ValueSignControl.Both
                             End If
                         Case 21
-                            If sStok <> "713" Then
+                            If sDenkuCd <> "713" Then
                                 ' The amount's sign rule is the quantity sign times the price
                                 ' sign. For example, -1 × 1 gives -1, so only negatives are
                                 ' allowed, and -1 × -1 gives 1, so both signs are allowed. If
