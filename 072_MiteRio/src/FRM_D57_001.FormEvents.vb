@@ -540,7 +540,7 @@ Partial Public Class FRM_D57_001
                 ' txtSeibiUriNo.
                 If btnHyoji.Enabled Then
                     'F1が押されたときにEnterでF4として処理するコントロール名は、ここに記載する
-                    Select Case CType(ac, Control).Name
+                    Select Case ac.Name
                         Case "txtSeibiUriNo"
                             kEnt = New System.Windows.Forms.KeyEventArgs(System.Windows.Forms.Keys.Return)
                             txtSeibiUriNo_KeyDown(sender, kEnt)
