@@ -438,7 +438,7 @@ Partial Public Class StockEntryForm
                 .OrderBy = "NSH.DEN_YMD DESC, NSH.DATA_NO DESC"
             End With
             intRtn = _nskData.GetDenpyoLst(typList, strEM, True)
-            If 0 = intRtn Then
+            If Com01Def.Com01Err.Ok = intRtn Then
                 Dim itmIdx As Integer = 0
                 ' ShowSansyoForDenNo is called only when more than one header has this number.
                 If 1 < typList.Count Then
@@ -472,7 +472,7 @@ Partial Public Class StockEntryForm
                 ' Cleared so that no earlier slip stays targeted after a failed load.
                 Me.m_Target.Initialize()
                 ' A return of 15 clears the screen without showing a message.
-                If intRtn <> 15 Then
+                If intRtn <> Com01Def.Com01Err.Inv Then
                     MessageBox.Show(strEM, C_GAMEN_NAME, _
                                               MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 End If
