@@ -25,7 +25,7 @@ Partial Public Class StockEntryForm
         Dim iRtn As Integer = -255
         Dim errSth As Com01Def.Com01Err
         Dim SqlStr As String
-        Dim HimabotarSet As DataSet = Nothing
+        Dim HinDs As DataSet = Nothing
 
         Try
             PO_ErrMsg = ""
@@ -56,8 +56,8 @@ Partial Public Class StockEntryForm
             SqlStr &= " M52.HIN_CD = '" & Replace(PI_HinCd, "'", "''") & "' AND "
             SqlStr &= " M52.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
-            HimabotarSet = New DataSet
-            errSth = FK01.gcnnMain.ExecuteAdapter(SqlStr, HimabotarSet, "")
+            HinDs = New DataSet
+            errSth = FK01.gcnnMain.ExecuteAdapter(SqlStr, HinDs, "")
             If errSth <> 0 Then
                 If errSth = Com01Def.Com01Err.Inv Then
                     'データが０件だった場合
@@ -72,7 +72,7 @@ Partial Public Class StockEntryForm
             End If
 
             ' Only the first row returned is used.
-            With HimabotarSet.Tables(0).Rows(0)
+            With HinDs.Tables(0).Rows(0)
                 ' A NULL in HIN_NM or JIGYOU_CD makes CStr throw, which ends in the Catch with
                 ' -255.
                 PO_HinNm1 = CStr(.Item("HIN_NM")).Trim
@@ -92,9 +92,9 @@ Partial Public Class StockEntryForm
 
             ' Errors while disposing are swallowed so they cannot replace the result already set.
             Try
-                If HimabotarSet IsNot Nothing Then
-                    HimabotarSet.Dispose()
-                    HimabotarSet = Nothing
+                If HinDs IsNot Nothing Then
+                    HinDs.Dispose()
+                    HinDs = Nothing
                 End If
             Catch ex As Exception
 
