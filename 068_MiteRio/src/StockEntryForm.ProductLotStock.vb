@@ -20,7 +20,7 @@ Partial Public Class StockEntryForm
     Private Function Read_M52_HIN(ByVal PI_HinCd As String,
                                   ByRef PO_HinNm1 As String,
                                   ByRef PO_JigyouCd As String,
-                                  ByRef PO_JiryouRm As String,
+                                  ByRef PO_JigyouRm As String,
                                   ByRef PO_ErrMsg As String) As Integer
         Dim iRtn As Integer = -255
         Dim errSth As Com01Def.Com01Err
@@ -33,7 +33,7 @@ Partial Public Class StockEntryForm
             '初期値設定
             PO_HinNm1 = ""
             PO_JigyouCd = ""
-            PO_JiryouRm = ""
+            PO_JigyouRm = ""
 
             PI_HinCd = Trim(PI_HinCd)
 
@@ -77,7 +77,7 @@ Partial Public Class StockEntryForm
                 ' -255.
                 PO_HinNm1 = CStr(.Item("HIN_NM")).Trim
                 PO_JigyouCd = CStr(.Item("JIGYOU_CD")).Trim
-                PO_JiryouRm = CStr(.Item("JIGYOU_RM")).Trim
+                PO_JigyouRm = CStr(.Item("JIGYOU_RM")).Trim
             End With
 
             iRtn = 0
