@@ -45,7 +45,7 @@ Partial Public Class StockEntryForm
                     .IsEntryOk = False
                     'パッケージクリア処理パラメータセット
                     'エラーメッセージが存在する場合は先頭に改行を付与
-                    FK01.FK01_FncClear_PGID(.TagerPdId, strErrMsg)
+                    FK01.FK01_FncClear_PGID(.TargetPgId, strErrMsg)
                     If strErrMsg <> "" Then
                         ' Messages are joined by a blank line. For example, "A" then "B" gives
                         ' "A", an empty line, then "B".

@@ -194,7 +194,7 @@ Partial Public Class StockEntryForm
     End Enum
     Private Structure typBgKickInfo
         Dim TaskType As bgKickType         ' 処理(排他)
-        Dim TagerPdId As String
+        Dim TargetPgId As String
 
         Dim ExeFullPath As String      ' In : Exe FullPath
         Dim ExeCmdLine As String       ' In : Exe へのCmdLine
@@ -203,7 +203,7 @@ Partial Public Class StockEntryForm
         Dim ErrMsg As String           ' Out: Err時のMsg
         Sub Initialize()
             TaskType = bgKickType.Empty
-            TagerPdId = ""
+            TargetPgId = ""
             ExeFullPath = ""
             ExeCmdLine = ""
 

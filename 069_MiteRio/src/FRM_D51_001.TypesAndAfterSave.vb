@@ -192,7 +192,7 @@ Partial Public Class FRM_D51_001
     'データベース起動処理の状態
     Private Structure typBgKickInfo
         Dim TaskType As bgKickType
-        Dim TagerPdId As String '立ち上げるパーツID
+        Dim TargetPgId As String '立ち上げるパーツID
         Dim ExeFullPath As String
         Dim ExeCmdLine As String
         Dim IsEntryOk As Boolean
@@ -200,7 +200,7 @@ Partial Public Class FRM_D51_001
         Dim ErrMsg As String
         Sub Initialize()
             TaskType = bgKickType.Empty
-            TagerPdId = ""
+            TargetPgId = ""
             ExeFullPath = ""
             ExeCmdLine = ""
             IsEntryOk = False
@@ -260,7 +260,7 @@ Partial Public Class FRM_D51_001
             If m_BgKick.IsEntryOk AndAlso Not m_BgKick.IsKickOk Then
                 m_BgKick.IsKickOk = False
                 m_BgKick.IsEntryOk = False
-                FK01.FK01_FncClear_PGID(m_BgKick.TagerPdId, sErr)
+                FK01.FK01_FncClear_PGID(m_BgKick.TargetPgId, sErr)
                 If sErr <> "" Then
                     If m_BgKick.ErrMsg <> "" Then
                         ' Messages are joined with a blank line between them, so several errors
