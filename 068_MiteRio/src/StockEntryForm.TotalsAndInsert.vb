@@ -62,10 +62,10 @@ Partial Public Class StockEntryForm
             ' out of the totals.
             For iRow = 0 To (iLastRow - m_SpdInfo.DanSuu + 1) Step m_SpdInfo.DanSuu
 
-                Dim bAangDel As Boolean = SpdComm.GetCellValue_Boolean(spd1_Main, iRow + m_SpdInfo.Fld(0).Dan, m_SpdInfo.Fld(0).Retu)
+                Dim bDelChk As Boolean = SpdComm.GetCellValue_Boolean(spd1_Main, iRow + m_SpdInfo.Fld(0).Dan, m_SpdInfo.Fld(0).Retu)
                 sSyoriKbn = SpdComm.GetCellValue_String(spd1_Main, iRow + m_SpdInfo.Fld(31).Dan, m_SpdInfo.Fld(31).Retu)
 
-                If bAangDel = False Then
+                If bDelChk = False Then
 
                     Dim decSUR As Decimal = 0
                     Dim decJUR As Decimal = 0
