@@ -27,7 +27,7 @@ Partial Public Class FRM_D53_001
     '   イベント処理
     '---------------------------------------------------------------------
     Private Sub txtKensyuNo_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles txtKensyuNo.KeyDown
-        Dim typFK03KenSearchEvZY As List(Of gtypFK03Ken) = New List(Of gtypFK03Ken) '伝票検索画面連動用
+        Dim aryKensyu As List(Of gtypFK03Ken) = New List(Of gtypFK03Ken) '伝票検索画面連動用
         Dim lngRtn As Integer = RtnOK
         Select Case e.KeyCode
             Case Keys.Enter
@@ -39,14 +39,14 @@ Partial Public Class FRM_D53_001
                     ' found, so a blank or unknown number both open the search screen.
                     If Trim(txtKensyuNo.Text) = "" Then
                         '検索画面を起動する'自動起動
-                        lngRtn = FK03Ken.ShowSansyo(Me, typFK03KenSearchEvZY, False, False, FK03Ken.genmFK03KenInitialCond_LogData.OutOfUse, False, False)
+                        lngRtn = FK03Ken.ShowSansyo(Me, aryKensyu, False, False, FK03Ken.genmFK03KenInitialCond_LogData.OutOfUse, False, False)
                         Call FK01_FncToTopGamen(Me.Handle, "")
 
                         If lngRtn = RtnOK Then
                             Dim zFD_Data As FK03Ken.gtypFK03Ken
                             ' A search that returns RtnOK is expected to have filled at least one
                             ' row; only the first row is used.
-                            zFD_Data = typFK03KenSearchEvZY(0)
+                            zFD_Data = aryKensyu(0)
 
                             Me.txtKensyuNo.Text = zFD_Data.KENSYU_NO
                             ' Left as modified so that when focus leaves, Validating reloads this
@@ -74,10 +74,10 @@ Partial Public Class FRM_D53_001
                             zFD_Data = Nothing
 
                             With m_Target
-                                .KENSYU_DATA_NO = typFK03KenSearchEvZY(0).KENSYU_DATA_NO
-                                .TOKSK_CD = typFK03KenSearchEvZY(0).TOKSK_CD
-                                .GENBA_CD = typFK03KenSearchEvZY(0).GENBA_CD
-                                .HENK_YMD = typFK03KenSearchEvZY(0).HENK_YMD
+                                .KENSYU_DATA_NO = aryKensyu(0).KENSYU_DATA_NO
+                                .TOKSK_CD = aryKensyu(0).TOKSK_CD
+                                .GENBA_CD = aryKensyu(0).GENBA_CD
+                                .HENK_YMD = aryKensyu(0).HENK_YMD
                             End With
                             ' True only when a record was picked from the search; a cancel sets it
                             ' back to False.
@@ -103,11 +103,11 @@ Partial Public Class FRM_D53_001
                 If Me.txtKensyuNo.ReadOnly = False Then
                     e.Handled = True
                     '検索画面を起動する'プルダウンで起動
-                    lngRtn = FK03Ken.ShowSansyo(Me, typFK03KenSearchEvZY, False, False, FK03Ken.genmFK03KenInitialCond_LogData.OutOfUse, False, False)
+                    lngRtn = FK03Ken.ShowSansyo(Me, aryKensyu, False, False, FK03Ken.genmFK03KenInitialCond_LogData.OutOfUse, False, False)
                     Call FK01_FncToTopGamen(Me.Handle, "")
 
                     If lngRtn = RtnOK Then
-                        Me.txtKensyuNo.Text = typFK03KenSearchEvZY(0).KENSYU_NO
+                        Me.txtKensyuNo.Text = aryKensyu(0).KENSYU_NO
                         Me.txtKensyuNo.Modified = True
 
                         ' In Add_2 only the number is taken from the search; the customer, site
@@ -115,7 +115,7 @@ Partial Public Class FRM_D53_001
                         If Not m_Mode = MyMode.Add_2 Then
                             Dim zFD_Data As FK03Ken.gtypFK03Ken
 
-                            zFD_Data = typFK03KenSearchEvZY(0)
+                            zFD_Data = aryKensyu(0)
                             Me.txtHenkYmd.Text = zFD_Data.HENK_YMD
                             Me.txtHenkYmd.Modified = False
                             Me.txtTokskCd.Text = zFD_Data.TOKSK_CD
@@ -134,13 +134,13 @@ Partial Public Class FRM_D53_001
                             zFD_Data = Nothing
 
                             With m_Target
-                                .KENSYU_DATA_NO = typFK03KenSearchEvZY(0).KENSYU_DATA_NO
-                                .TOKSK_CD = typFK03KenSearchEvZY(0).TOKSK_CD
-                                .GENBA_CD = typFK03KenSearchEvZY(0).GENBA_CD
-                                .HENK_YMD = typFK03KenSearchEvZY(0).HENK_YMD
+                                .KENSYU_DATA_NO = aryKensyu(0).KENSYU_DATA_NO
+                                .TOKSK_CD = aryKensyu(0).TOKSK_CD
+                                .GENBA_CD = aryKensyu(0).GENBA_CD
+                                .HENK_YMD = aryKensyu(0).HENK_YMD
                                 ' HENK_YMD_DEF keeps the loaded date alongside HENK_YMD, which the
                                 ' display button later overwrites from the screen.
-                                .HENK_YMD_DEF = typFK03KenSearchEvZY(0).HENK_YMD
+                                .HENK_YMD_DEF = aryKensyu(0).HENK_YMD
                             End With
                         End If
                         m_bAutoDenpyoBox = True
