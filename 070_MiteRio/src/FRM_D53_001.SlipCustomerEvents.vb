@@ -43,35 +43,35 @@ Partial Public Class FRM_D53_001
                         Call FK01_FncToTopGamen(Me.Handle, "")
 
                         If lngRtn = RtnOK Then
-                            Dim zFD_Data As FK03Ken.gtypFK03Ken
+                            Dim selKensyu As FK03Ken.gtypFK03Ken
                             ' A search that returns RtnOK is expected to have filled at least one
                             ' row; only the first row is used.
-                            zFD_Data = aryKensyu(0)
+                            selKensyu = aryKensyu(0)
 
-                            Me.txtKensyuNo.Text = zFD_Data.KENSYU_NO
+                            Me.txtKensyuNo.Text = selKensyu.KENSYU_NO
                             ' Left as modified so that when focus leaves, Validating reloads this
                             ' number from the database and enables the date and name fields, which
                             ' only happens there.
                             Me.txtKensyuNo.Modified = True
-                            Me.txtHenkYmd.Text = zFD_Data.HENK_YMD
+                            Me.txtHenkYmd.Text = selKensyu.HENK_YMD
                             ' The other fields are marked unmodified so their own Validating
                             ' handlers do not redo a lookup; the customer one would also clear the
                             ' site.
                             Me.txtHenkYmd.Modified = False
-                            Me.txtTokskCd.Text = zFD_Data.TOKSK_CD
+                            Me.txtTokskCd.Text = selKensyu.TOKSK_CD
                             Me.txtTokskCd.Modified = False
-                            Me.txtTokskNm1.Text = zFD_Data.TOKSK_NM1
+                            Me.txtTokskNm1.Text = selKensyu.TOKSK_NM1
                             Me.txtTokskNm1.Modified = False
-                            Me.txtTokskNm2.Text = zFD_Data.TOKSK_NM2
+                            Me.txtTokskNm2.Text = selKensyu.TOKSK_NM2
                             Me.txtTokskNm2.Modified = False
-                            Me.txtGenbaCd.Text = zFD_Data.GENBA_CD
+                            Me.txtGenbaCd.Text = selKensyu.GENBA_CD
                             Me.txtGenbaCd.Modified = False
-                            Me.txtGenbaNm1.Text = zFD_Data.GENBA_NM1
+                            Me.txtGenbaNm1.Text = selKensyu.GENBA_NM1
                             Me.txtGenbaNm1.Modified = False
-                            Me.txtGenbaNm2.Text = zFD_Data.GENBA_NM2
+                            Me.txtGenbaNm2.Text = selKensyu.GENBA_NM2
                             Me.txtGenbaNm2.Modified = False
 
-                            zFD_Data = Nothing
+                            selKensyu = Nothing
 
                             With m_Target
                                 .KENSYU_DATA_NO = aryKensyu(0).KENSYU_DATA_NO
@@ -113,25 +113,25 @@ Partial Public Class FRM_D53_001
                         ' In Add_2 only the number is taken from the search; the customer, site
                         ' and date are left as entered.
                         If Not m_Mode = MyMode.Add_2 Then
-                            Dim zFD_Data As FK03Ken.gtypFK03Ken
+                            Dim selKensyu As FK03Ken.gtypFK03Ken
 
-                            zFD_Data = aryKensyu(0)
-                            Me.txtHenkYmd.Text = zFD_Data.HENK_YMD
+                            selKensyu = aryKensyu(0)
+                            Me.txtHenkYmd.Text = selKensyu.HENK_YMD
                             Me.txtHenkYmd.Modified = False
-                            Me.txtTokskCd.Text = zFD_Data.TOKSK_CD
+                            Me.txtTokskCd.Text = selKensyu.TOKSK_CD
                             Me.txtTokskCd.Modified = False
-                            Me.txtTokskNm1.Text = zFD_Data.TOKSK_NM1
+                            Me.txtTokskNm1.Text = selKensyu.TOKSK_NM1
                             Me.txtTokskNm1.Modified = False
-                            Me.txtTokskNm2.Text = zFD_Data.TOKSK_NM2
+                            Me.txtTokskNm2.Text = selKensyu.TOKSK_NM2
                             Me.txtTokskNm2.Modified = False
-                            Me.txtGenbaCd.Text = zFD_Data.GENBA_CD
+                            Me.txtGenbaCd.Text = selKensyu.GENBA_CD
                             Me.txtGenbaCd.Modified = False
-                            Me.txtGenbaNm1.Text = zFD_Data.GENBA_NM1
+                            Me.txtGenbaNm1.Text = selKensyu.GENBA_NM1
                             Me.txtGenbaNm1.Modified = False
-                            Me.txtGenbaNm2.Text = zFD_Data.GENBA_NM2
+                            Me.txtGenbaNm2.Text = selKensyu.GENBA_NM2
                             Me.txtGenbaNm2.Modified = False
 
-                            zFD_Data = Nothing
+                            selKensyu = Nothing
 
                             With m_Target
                                 .KENSYU_DATA_NO = aryKensyu(0).KENSYU_DATA_NO
