@@ -8,7 +8,6 @@ Partial Public Class CLS_D11_Uri
         Dim SQL_Daicyo As New System.Text.StringBuilder
         Dim SQL_Joken_Daicyo As String
         Dim SQL_Joken_Bugen As String
-        Dim SQL_Select_Daicyo As String
 
 
         SQL_Daicyo.Length = 0
@@ -585,9 +584,7 @@ Partial Public Class CLS_D11_Uri
             End If
         End With
 
-        SQL_Select_Daicyo = SQL_Daicyo.ToString
-
-        Return SQL_Select_Daicyo
+        Return SQL_Daicyo.ToString
 
     End Function
 
