@@ -21,8 +21,6 @@ Partial Public Class CLS_D53_Kensyu
         Dim sb As New StringBuilder
         sb.Length = 0
 
-        Dim retSQLstr As String
-
         ' Every condition in this block ends with " AND ", and the company condition below closes
         ' the chain. With no search fields set, the WHERE clause holds only the company filter.
         With m_Joken
@@ -144,8 +142,7 @@ Partial Public Class CLS_D53_Kensyu
         sb.AppendLine("ORDER BY ")
         sb.AppendLine(" D54_SEIBI.KENSYU_DATA_NO ASC , D54_SEIBI.KENSYU_MEI_SEQ ASC , D54_SEIBI.KENSYU_LINE_NO ASC ")
 
-        retSQLstr = sb.ToString
-        Return retSQLstr
+        Return sb.ToString
 
     End Function
 
