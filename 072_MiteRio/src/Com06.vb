@@ -1819,7 +1819,6 @@ Public Module Com06
     ''' <remarks>
     ''' </remarks>
     Private Function GetAfterDecimalPointValue(ByVal strValue As String) As String
-        Dim ret As String
         Dim intIndex As Integer = 0
         Dim sb As New Text.StringBuilder
         ' Returns the characters after the first "." as text, or "0" when there is no point.
@@ -1837,8 +1836,7 @@ Public Module Com06
             End If
         End If
 
-        ret = sb.ToString
-        Return ret
+        Return sb.ToString
     End Function
 
     ''' <summary>
