@@ -20,7 +20,7 @@ Public Class FRM_D53_003
 
     Private m_RefreshOnly_On_Knsk As Boolean                                    'データソース更新のみのフラグ（ソート・幅変更は変化させない）
     Private m_sBgErrMsg As String                                               '非同期処理のエラーメッセージ
-    Private m_SerchCompFl As Boolean                                               '検索完了フラグ
+    Private m_SearchCompFl As Boolean                                               '検索完了フラグ
 
     Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
@@ -35,7 +35,7 @@ Public Class FRM_D53_003
 
         m_RefreshOnly_On_Knsk = False                                       'データソース更新のみのフラグ（ソート・幅変更は変化させない）
         m_sBgErrMsg = ""                                                    '非同期処理のエラーメッセージ
-        m_SerchCompFl = False                                                '検索完了フラグ
+        m_SearchCompFl = False                                                '検索完了フラグ
 
         InitializeComponent()
         Dim w_ErrMsg As String = ""
@@ -248,16 +248,16 @@ Public Class FRM_D53_003
                     e.Handled = True
 
                     ' Moving focus to the search button validates the field being edited. Its
-                    ' Validated handler may already have run a search and set m_SerchCompFl. The
+                    ' Validated handler may already have run a search and set m_SearchCompFl. The
                     ' check below then skips a second search, and the flag is cleared so the next
                     ' F1 searches again.
-                    m_SerchCompFl = False
+                    m_SearchCompFl = False
                     btnSearch.Focus()
 
-                    If m_SerchCompFl = False Then
+                    If m_SearchCompFl = False Then
                         SearchData()
                     End If
-                    m_SerchCompFl = False
+                    m_SearchCompFl = False
                 End If
                 Return
             Case Keys.F5
@@ -444,7 +444,7 @@ Public Class FRM_D53_003
             SearchData()
             ' Marks that a search has just run, so the F1 that caused this validation does not
             ' search again.
-            m_SerchCompFl = True
+            m_SearchCompFl = True
         End If
     End Sub
 
@@ -480,7 +480,7 @@ Public Class FRM_D53_003
             End Select
             If w_bModified = True Then
                 SearchData()
-                m_SerchCompFl = True
+                m_SearchCompFl = True
             End If
 
         Catch ex As Exception
