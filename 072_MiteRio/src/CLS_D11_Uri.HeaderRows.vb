@@ -79,8 +79,8 @@ Partial Public Class CLS_D11_Uri
 
             ' The StackTrace is created inside the catch, so frame 0 is this method itself. The
             ' message names this class and method, not where the exception arose.
-            Dim objStcakTrace As New StackTrace()
-            Dim objStcakFrame As StackFrame = objStcakTrace.GetFrame(0)
+            Dim objStackTrace As New StackTrace()
+            Dim objStcakFrame As StackFrame = objStackTrace.GetFrame(0)
 
             PO_ErrMsg = ex.Message + vbCrLf + vbCrLf +
                         objStcakFrame.GetMethod.ReflectedType.ToString + vbCrLf +
@@ -178,8 +178,8 @@ Partial Public Class CLS_D11_Uri
 
         Catch ex As Exception
 
-            Dim objStcakTrace As New StackTrace()
-            Dim objStcakFrame As StackFrame = objStcakTrace.GetFrame(0)
+            Dim objStackTrace As New StackTrace()
+            Dim objStcakFrame As StackFrame = objStackTrace.GetFrame(0)
 
             PO_ErrMsg = ex.Message + vbCrLf + vbCrLf +
                         objStcakFrame.GetMethod.ReflectedType.ToString + vbCrLf +
@@ -425,8 +425,8 @@ Partial Public Class CLS_D11_Uri
 
         Catch ex As Exception
 
-            Dim objStcakTrace As New StackTrace()
-            Dim objStcakFrame As StackFrame = objStcakTrace.GetFrame(0)
+            Dim objStackTrace As New StackTrace()
+            Dim objStcakFrame As StackFrame = objStackTrace.GetFrame(0)
 
             PO_ErrMsg = ex.Message + vbCrLf + vbCrLf +
                         objStcakFrame.GetMethod.ReflectedType.ToString + vbCrLf +
@@ -587,8 +587,8 @@ Partial Public Class CLS_D11_Uri
 
         Catch ex As Exception
 
-            Dim objStcakTrace As New StackTrace()
-            Dim objStcakFrame As StackFrame = objStcakTrace.GetFrame(0)
+            Dim objStackTrace As New StackTrace()
+            Dim objStcakFrame As StackFrame = objStackTrace.GetFrame(0)
 
             PO_ErrMsg = ex.Message + vbCrLf + vbCrLf +
                         objStcakFrame.GetMethod.ReflectedType.ToString + vbCrLf +
@@ -658,8 +658,8 @@ Partial Public Class CLS_D11_Uri
 
         Catch ex As Exception
 
-            Dim objStcakTrace As New StackTrace()
-            Dim objStcakFrame As StackFrame = objStcakTrace.GetFrame(0)
+            Dim objStackTrace As New StackTrace()
+            Dim objStcakFrame As StackFrame = objStackTrace.GetFrame(0)
 
             PO_ErrMsg = ex.Message + vbCrLf + vbCrLf +
                         objStcakFrame.GetMethod.ReflectedType.ToString + vbCrLf +
