@@ -80,11 +80,11 @@ Partial Public Class CLS_D11_Uri
             ' The StackTrace is created inside the catch, so frame 0 is this method itself. The
             ' message names this class and method, not where the exception arose.
             Dim objStackTrace As New StackTrace()
-            Dim objStcakFrame As StackFrame = objStackTrace.GetFrame(0)
+            Dim objStackFrame As StackFrame = objStackTrace.GetFrame(0)
 
             PO_ErrMsg = ex.Message + vbCrLf + vbCrLf +
-                        objStcakFrame.GetMethod.ReflectedType.ToString + vbCrLf +
-                        objStcakFrame.GetMethod.Name.ToString
+                        objStackFrame.GetMethod.ReflectedType.ToString + vbCrLf +
+                        objStackFrame.GetMethod.Name.ToString
 
         End Try
 
@@ -179,11 +179,11 @@ Partial Public Class CLS_D11_Uri
         Catch ex As Exception
 
             Dim objStackTrace As New StackTrace()
-            Dim objStcakFrame As StackFrame = objStackTrace.GetFrame(0)
+            Dim objStackFrame As StackFrame = objStackTrace.GetFrame(0)
 
             PO_ErrMsg = ex.Message + vbCrLf + vbCrLf +
-                        objStcakFrame.GetMethod.ReflectedType.ToString + vbCrLf +
-                        objStcakFrame.GetMethod.Name.ToString
+                        objStackFrame.GetMethod.ReflectedType.ToString + vbCrLf +
+                        objStackFrame.GetMethod.Name.ToString
 
         End Try
 
@@ -426,11 +426,11 @@ Partial Public Class CLS_D11_Uri
         Catch ex As Exception
 
             Dim objStackTrace As New StackTrace()
-            Dim objStcakFrame As StackFrame = objStackTrace.GetFrame(0)
+            Dim objStackFrame As StackFrame = objStackTrace.GetFrame(0)
 
             PO_ErrMsg = ex.Message + vbCrLf + vbCrLf +
-                        objStcakFrame.GetMethod.ReflectedType.ToString + vbCrLf +
-                        objStcakFrame.GetMethod.Name.ToString
+                        objStackFrame.GetMethod.ReflectedType.ToString + vbCrLf +
+                        objStackFrame.GetMethod.Name.ToString
 
         End Try
 
@@ -588,11 +588,11 @@ Partial Public Class CLS_D11_Uri
         Catch ex As Exception
 
             Dim objStackTrace As New StackTrace()
-            Dim objStcakFrame As StackFrame = objStackTrace.GetFrame(0)
+            Dim objStackFrame As StackFrame = objStackTrace.GetFrame(0)
 
             PO_ErrMsg = ex.Message + vbCrLf + vbCrLf +
-                        objStcakFrame.GetMethod.ReflectedType.ToString + vbCrLf +
-                        objStcakFrame.GetMethod.Name.ToString
+                        objStackFrame.GetMethod.ReflectedType.ToString + vbCrLf +
+                        objStackFrame.GetMethod.Name.ToString
 
         End Try
 
@@ -659,11 +659,11 @@ Partial Public Class CLS_D11_Uri
         Catch ex As Exception
 
             Dim objStackTrace As New StackTrace()
-            Dim objStcakFrame As StackFrame = objStackTrace.GetFrame(0)
+            Dim objStackFrame As StackFrame = objStackTrace.GetFrame(0)
 
             PO_ErrMsg = ex.Message + vbCrLf + vbCrLf +
-                        objStcakFrame.GetMethod.ReflectedType.ToString + vbCrLf +
-                        objStcakFrame.GetMethod.Name.ToString
+                        objStackFrame.GetMethod.ReflectedType.ToString + vbCrLf +
+                        objStackFrame.GetMethod.Name.ToString
 
         End Try
 
