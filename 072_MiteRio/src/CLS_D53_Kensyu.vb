@@ -296,15 +296,15 @@ Partial Public Class CLS_D53_Kensyu
                 For ii As Integer = PO_Struct.Bd.Count - 1 To 0 Step -1
                     ' The loop runs backwards so removing an entry does not shift the entries
                     ' still to be checked.
-                    Dim Work08 As gtypKensyuBd = Nothing
-                    Work08 = PO_Struct.Bd.Item(ii)
+                    Dim wBd As gtypKensyuBd = Nothing
+                    wBd = PO_Struct.Bd.Item(ii)
 
                     ' An entry is dropped only when both product codes are empty and its
                     ' maintenance total is exactly zero.
-                    If Work08.MESSON_HIN_CD = "" _
-                        AndAlso Work08.ZENSON_HIN_CD = "" _
-                        AndAlso Work08.SumSeibiSur = Decimal.Zero Then
-                        PO_Struct.Bd.Remove(Work08)
+                    If wBd.MESSON_HIN_CD = "" _
+                        AndAlso wBd.ZENSON_HIN_CD = "" _
+                        AndAlso wBd.SumSeibiSur = Decimal.Zero Then
+                        PO_Struct.Bd.Remove(wBd)
                     End If
                 Next
 
