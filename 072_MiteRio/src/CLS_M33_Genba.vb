@@ -1627,7 +1627,7 @@ Public Class CLS_M33_Genba
         Dim SQLErr As Com01Def.Com01Err
         Dim sErr As String = ""
         Dim strSQL As String
-        Dim dshinZai As DataSet = Nothing
+        Dim dsGenba As DataSet = Nothing
         Dim ocode As Integer
         Dim RtnCode As String = ""
 
@@ -1650,9 +1650,9 @@ Public Class CLS_M33_Genba
             strSQL &= " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
             strSQL &= "ORDER BY " & CodeCol & " DESC"
 
-            dshinZai = New DataSet()
+            dsGenba = New DataSet()
 
-            SQLErr = Me.m_Com01.ExecuteAdapter(strSQL, dshinZai, "")
+            SQLErr = Me.m_Com01.ExecuteAdapter(strSQL, dsGenba, "")
 
             If SQLErr < 0 Then
                 '異常終了
@@ -1665,9 +1665,9 @@ Public Class CLS_M33_Genba
                 Try
                     ' Codes that ISNUMERIC accepts but Integer.Parse rejects, or that exceed the
                     ' Integer range, end here with a message and an empty return value.
-                    ocode = Integer.Parse(CStr(dshinZai.Tables(0).Rows(0).Item(CodeCol)).Trim)
+                    ocode = Integer.Parse(CStr(dsGenba.Tables(0).Rows(0).Item(CodeCol)).Trim)
                 Catch ex As Exception
-                    sErr = "登録済みの現場コードを数値に変換できませんでした。[" & CStr(dshinZai.Tables(0).Rows(0).Item(CodeCol)).Trim & "]"
+                    sErr = "登録済みの現場コードを数値に変換できませんでした。[" & CStr(dsGenba.Tables(0).Rows(0).Item(CodeCol)).Trim & "]"
                     Exit Try
                 End Try
 
@@ -1685,8 +1685,8 @@ Public Class CLS_M33_Genba
 
         Finally
             Try
-                If dshinZai IsNot Nothing Then
-                    dshinZai.Dispose()
+                If dsGenba IsNot Nothing Then
+                    dsGenba.Dispose()
                 End If
             Catch ex As Exception
 
