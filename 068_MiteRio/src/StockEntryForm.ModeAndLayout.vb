@@ -10,7 +10,7 @@ Partial Public Class StockEntryForm
         '戻り値   0=OK, 1以上=想定内NG, -1=想定外エラー, -255=初期値
 
         Dim objControl As Control = New Control
-        Dim objControlDummy As Control = New Control
+        Dim objChild As Control = New Control
         Dim blnUse As Boolean
         Dim intBottom As Integer = 0
 
@@ -28,8 +28,8 @@ Partial Public Class StockEntryForm
                 If objControl.GetType.Name = "Panel" Then
                     '子が1つでもVisibleならパネルもVisible
                     blnUse = False
-                    For Each objControlDummy In objControl.Controls
-                        If objControlDummy.Visible Then
+                    For Each objChild In objControl.Controls
+                        If objChild.Visible Then
                             blnUse = True
                             Exit For
                         End If
