@@ -715,7 +715,7 @@ Partial Public Class FRM_D55_001
     Private Function ShrinkHeaderPanel(ByRef PO_ErrMsg As String) As Integer
         Const FUNCTION_NAME As String = "ShrinkHeaderPanel"
 
-        Dim ctlTest As Control = New Control()      'Panel内のPanel取得用
+        Dim ctlPanel As Control = New Control()      'Panel内のPanel取得用
 
         Dim ctlChild As Control = New Control()     'スクエアヘッダPanel内の子コントロール
         Dim blnShow As Boolean                      'スクエアヘッダPanel内に表示されるコントロールの有無
@@ -729,21 +729,21 @@ Partial Public Class FRM_D55_001
             ''まず、スクエアヘッダPanel内のPanelを対象にして
             'すべての子コントロールの表示がFalseだったら、Panel.Visible を False へ
             '(表示されるコントロールが一つでもあったら、Panel.Visible は True（引継表示と非表示の記載対策　例：引継明細（ｻｰﾎﾞｽ切り替え伝票用)))
-            For Each ctlTest In pnlHd.Controls
+            For Each ctlPanel In pnlHd.Controls
                 ' The exact type name is compared, so controls derived from Panel are not matched.
                 ' A panel with no children also stays hidden, since blnShow stays False.
-                If ctlTest.GetType.Name = "Panel" Then
+                If ctlPanel.GetType.Name = "Panel" Then
                     blnShow = False
-                    For Each ctlChild In ctlTest.Controls
+                    For Each ctlChild In ctlPanel.Controls
                         If ctlChild.Visible Then
                             blnShow = True
                             Exit For
                         End If
                     Next
                     If blnShow = False Then
-                        ctlTest.Visible = False
+                        ctlPanel.Visible = False
                     Else
-                        ctlTest.Visible = True
+                        ctlPanel.Visible = True
                     End If
                 End If
             Next
