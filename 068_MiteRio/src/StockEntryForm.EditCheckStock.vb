@@ -85,7 +85,7 @@ Partial Public Class StockEntryForm
             '伝区に応じて倉庫情報を設定
             '(711, 712,713, 710, 714)
             Dim DenpyoKbn As String
-            DenpyoKbn = CStr(m_NskNew.DENKU_CD)
+            DenpyoKbn = m_NskNew.DENKU_CD
             ' The slip type decides which warehouses apply. The unused side is reset so no value
             ' is left from an earlier slip. An unknown code stops the load before anything is
             ' shown on screen.
