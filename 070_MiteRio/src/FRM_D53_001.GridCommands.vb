@@ -415,7 +415,7 @@ Partial Public Class FRM_D53_001
             Call SetCellValue_Decimal(Me.spd1_Main, _
                               iRow + m_SpdInfo.Fld(18).Dan, _
                               m_SpdInfo.Fld(18).Retu, _
-                                CDec(frm.m_SeibiInfo.SumSeibiSur), True)
+                                frm.m_SeibiInfo.SumSeibiSur, True)
 
             wHideFld.lstSeibi = frm.m_SeibiInfo.lstSeibi
 
