@@ -158,7 +158,7 @@ Partial Public Class StockEntryForm
                 '重量計算方法
                 SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(49).Dan, .Fld(49).Retu, CType(PI_HinStruct.JUR_HSU_FL, FKDef.genmJurHsuFl))
                 'lot送り
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(48).Dan, .Fld(48).Retu, CType(PI_HinStruct.LOT_FL, FKDef.genmLotFl))
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(48).Dan, .Fld(48).Retu, PI_HinStruct.LOT_FL)
                 '在庫要否
                 SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(35).Dan, .Fld(35).Retu, PI_HinStruct.ZAIKO_YOUHI)
 
