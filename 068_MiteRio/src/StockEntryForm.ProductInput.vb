@@ -156,7 +156,7 @@ Partial Public Class StockEntryForm
                 '事業所
                 SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(34).Dan, .Fld(34).Retu, Trim(PI_HinStruct.JIGYOU_CD))
                 '重量計算方法
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(49).Dan, .Fld(49).Retu, CType(PI_HinStruct.JUR_HSU_FL, FKDef.genmJurHsuFl))
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(49).Dan, .Fld(49).Retu, PI_HinStruct.JUR_HSU_FL)
                 'lot送り
                 SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(48).Dan, .Fld(48).Retu, PI_HinStruct.LOT_FL)
                 '在庫要否
