@@ -25,7 +25,7 @@ Public Class FRM_D53_005
     ''' <summary>
     ''' Visible fields come first, in display order, and Count_Dsp is their count (6). SIRSK_CD
     ''' shares value 6 with Count_Dsp, so the hidden supplier code is field 6 and Count_All is 7.
-    ''' Many places use these numbers directly (Fld(4), Fld(5), Fld(6), Tag 1 to 5), so the order
+    ''' Editor Tags and Case labels use these numbers directly (Tag 1 to 5), so the order
     ''' must not change.
     ''' </summary>
     Private Enum fldId As Integer
@@ -908,7 +908,7 @@ Public Class FRM_D53_005
 
                             e.Handled = True
                             '非表示列よりデータを抽出
-                            Dim SirskCode As String = SpdComm.GetCellValue_String(spd1_Main, editorTag + m_SpdInfo.Fld(6).Dan, m_SpdInfo.Fld(6).Retu)
+                            Dim SirskCode As String = SpdComm.GetCellValue_String(spd1_Main, editorTag + m_SpdInfo.Fld(fldId.SIRSK_CD).Dan, m_SpdInfo.Fld(fldId.SIRSK_CD).Retu)
 
                             If FK02.FK02_Search_Sirsk(SirskCode, True, FK02.FK02Siyokbn.SiyoOn, FK01.gstrInpJigyou) = 0 Then
                                 m_MeisaiInput_Sirsk = FK02.gusrFK02_Sirsk
@@ -951,7 +951,7 @@ Public Class FRM_D53_005
                             Select Case CType(txtEditorStr_Nm.Tag, Integer)
                                 Case 4
                                     e.Handled = True
-                                    txtSei = SpdComm.GetCellValue_String(spd1_Main, editorTag - m_SpdInfo.DanSuu + m_SpdInfo.Fld(4).Dan, m_SpdInfo.Fld(4).Retu)
+                                    txtSei = SpdComm.GetCellValue_String(spd1_Main, editorTag - m_SpdInfo.DanSuu + m_SpdInfo.Fld(fldId.BIKOU).Dan, m_SpdInfo.Fld(fldId.BIKOU).Retu)
                                     With txtEditorStr_Nm
                                         .Text = txtSei
                                         .Modified = True
@@ -963,8 +963,8 @@ Public Class FRM_D53_005
                                     m_MeisaiInput_Sirsk.Initialize()
                                     ' The hidden code and the visible name are both taken from the
                                     ' row above, so the pair stays consistent.
-                                    m_MeisaiInput_Sirsk.SIRSK_CD = SpdComm.GetCellValue_String(spd1_Main, editorTag - m_SpdInfo.DanSuu + m_SpdInfo.Fld(6).Dan, m_SpdInfo.Fld(6).Retu)
-                                    m_MeisaiInput_Sirsk.SIRSK_RM = SpdComm.GetCellValue_String(spd1_Main, editorTag - m_SpdInfo.DanSuu + m_SpdInfo.Fld(5).Dan, m_SpdInfo.Fld(5).Retu)
+                                    m_MeisaiInput_Sirsk.SIRSK_CD = SpdComm.GetCellValue_String(spd1_Main, editorTag - m_SpdInfo.DanSuu + m_SpdInfo.Fld(fldId.SIRSK_CD).Dan, m_SpdInfo.Fld(fldId.SIRSK_CD).Retu)
+                                    m_MeisaiInput_Sirsk.SIRSK_RM = SpdComm.GetCellValue_String(spd1_Main, editorTag - m_SpdInfo.DanSuu + m_SpdInfo.Fld(fldId.SIRSK_RM).Dan, m_SpdInfo.Fld(fldId.SIRSK_RM).Retu)
                                     With txtEditorStr_Nm
                                         .Text = m_MeisaiInput_Sirsk.SIRSK_RM
                                         .Modified = True
@@ -1615,7 +1615,7 @@ Public Class FRM_D53_005
             ' quantity, 2 unit price, 3 cost price, 4 note, 5 supplier.
             Select Case editorDanIdx
                 Case 0
-                    Dim pFld As gtypSpdFldInfo = m_SpdInfo.Fld(0)
+                    Dim pFld As gtypSpdFldInfo = m_SpdInfo.Fld(fldId.SEIBI_NM)
                     SpdComm.SetCellValue_String(spd1_Main, danStartRow + pFld.Dan, pFld.Retu, editorStr, blnResizeCol_Title)
 
                     Dim drTarget As System.Data.DataRow = Nothing
@@ -1631,10 +1631,10 @@ Public Class FRM_D53_005
                     ' A typed name with no exact key match leaves the row's unit price, cost price
                     ' and supplier as they were. Only a listed name overwrites all four.
                     If drTarget IsNot Nothing Then
-                        SpdComm.SetCellValue_Decimal(spd1_Main, danStartRow + m_SpdInfo.Fld(2).Dan, m_SpdInfo.Fld(2).Retu, CDec(drTarget("TANKA")))
-                        SpdComm.SetCellValue_Decimal(spd1_Main, danStartRow + m_SpdInfo.Fld(3).Dan, m_SpdInfo.Fld(3).Retu, CDec(drTarget("GENTANKA")))
-                        SpdComm.SetCellValue_String(spd1_Main, danStartRow + m_SpdInfo.Fld(6).Dan, m_SpdInfo.Fld(6).Retu, CStr(drTarget("SIRSK_CD")).Trim)
-                        SpdComm.SetCellValue_String(spd1_Main, danStartRow + m_SpdInfo.Fld(5).Dan, m_SpdInfo.Fld(5).Retu, CStr(drTarget("SIRSK_RM")).Trim)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, danStartRow + m_SpdInfo.Fld(fldId.TANKA).Dan, m_SpdInfo.Fld(fldId.TANKA).Retu, CDec(drTarget("TANKA")))
+                        SpdComm.SetCellValue_Decimal(spd1_Main, danStartRow + m_SpdInfo.Fld(fldId.GENTANKA).Dan, m_SpdInfo.Fld(fldId.GENTANKA).Retu, CDec(drTarget("GENTANKA")))
+                        SpdComm.SetCellValue_String(spd1_Main, danStartRow + m_SpdInfo.Fld(fldId.SIRSK_CD).Dan, m_SpdInfo.Fld(fldId.SIRSK_CD).Retu, CStr(drTarget("SIRSK_CD")).Trim)
+                        SpdComm.SetCellValue_String(spd1_Main, danStartRow + m_SpdInfo.Fld(fldId.SIRSK_RM).Dan, m_SpdInfo.Fld(fldId.SIRSK_RM).Retu, CStr(drTarget("SIRSK_RM")).Trim)
                     End If
 
                     ' The flag returned by the name write decides the follow-up. A non-empty name
@@ -1649,31 +1649,31 @@ Public Class FRM_D53_005
                     End If
 
                 Case 1
-                    Dim pFld As gtypSpdFldInfo = m_SpdInfo.Fld(1)
+                    Dim pFld As gtypSpdFldInfo = m_SpdInfo.Fld(fldId.SUR)
 
                     SpdComm.SetCellValue_Decimal(spd1_Main, danStartRow + pFld.Dan, pFld.Retu, editorVal, blnResizeCol_Title)
 
                 Case 3
-                    Dim pFld As gtypSpdFldInfo = m_SpdInfo.Fld(3)
+                    Dim pFld As gtypSpdFldInfo = m_SpdInfo.Fld(fldId.GENTANKA)
 
                     SpdComm.SetCellValue_Decimal(spd1_Main, danStartRow + pFld.Dan, pFld.Retu, editorVal, blnResizeCol_Title)
 
                 Case 2
-                    Dim pFld As gtypSpdFldInfo = m_SpdInfo.Fld(2)
+                    Dim pFld As gtypSpdFldInfo = m_SpdInfo.Fld(fldId.TANKA)
 
                     SpdComm.SetCellValue_Decimal(spd1_Main, danStartRow + pFld.Dan, pFld.Retu, editorVal, blnResizeCol_Title)
 
                 Case 4
-                    Dim pFld As gtypSpdFldInfo = m_SpdInfo.Fld(4)
+                    Dim pFld As gtypSpdFldInfo = m_SpdInfo.Fld(fldId.BIKOU)
 
                     SpdComm.SetCellValue_String(spd1_Main, danStartRow + pFld.Dan, pFld.Retu, editorStr, blnResizeCol_Title)
 
                 ' The supplier editor is read-only, so the values reaching here come only from
                 ' m_MeisaiInput_Sirsk: filled by the search or Ctrl+F, or cleared by Delete/Back.
-                ' The hidden code Fld(6) is written first, and the visible name is written only
+                ' The hidden code SIRSK_CD is written first, and the visible name is written only
                 ' when that write sets the flag.
                 Case 5
-                    Dim pFld As gtypSpdFldInfo = m_SpdInfo.Fld(6)
+                    Dim pFld As gtypSpdFldInfo = m_SpdInfo.Fld(fldId.SIRSK_CD)
 
 
                     '仕入先CD
@@ -1681,7 +1681,7 @@ Public Class FRM_D53_005
 
                     '仕入先名
                     If blnResizeCol_Title = True Then
-                        pFld = m_SpdInfo.Fld(5)
+                        pFld = m_SpdInfo.Fld(fldId.SIRSK_RM)
                         SpdComm.SetCellValue_String(spd1_Main, danStartRow + pFld.Dan, pFld.Retu, m_MeisaiInput_Sirsk.SIRSK_RM, False)
                     End If
 
@@ -1759,14 +1759,14 @@ Public Class FRM_D53_005
 
             With m_SpdInfo
 
-                tgtFld = .Fld(0)        '整備名
+                tgtFld = .Fld(fldId.SEIBI_NM)        '整備名
                 txtSeibiNm = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + tgtFld.Dan, tgtFld.Retu)
 
-                tgtFld = .Fld(1)        'セット数
+                tgtFld = .Fld(fldId.SUR)        'セット数
                 decSetSuu = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + tgtFld.Dan, tgtFld.Retu)
 
                 '空は編集可能
-                tgtFld = .Fld(0)
+                tgtFld = .Fld(fldId.SEIBI_NM)
                 SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + tgtFld.Dan, tgtFld.Retu, True)
 
                 ' Lock rules per row: with no work name only the name cell is editable; with a
@@ -1777,62 +1777,62 @@ Public Class FRM_D53_005
                 If txtSeibiNm = "" Then
 
                     'セット数
-                    tgtFld = .Fld(1)
+                    tgtFld = .Fld(fldId.SUR)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + tgtFld.Dan, tgtFld.Retu, False)
 
                     '単価
-                    tgtFld = .Fld(2)
+                    tgtFld = .Fld(fldId.TANKA)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + tgtFld.Dan, tgtFld.Retu, False)
 
                     '原単価
-                    tgtFld = .Fld(3)
+                    tgtFld = .Fld(fldId.GENTANKA)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + tgtFld.Dan, tgtFld.Retu, False)
 
                     '備考
-                    tgtFld = .Fld(4)
+                    tgtFld = .Fld(fldId.BIKOU)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + tgtFld.Dan, tgtFld.Retu, False)
 
                     '仕入先
-                    tgtFld = .Fld(5)
+                    tgtFld = .Fld(fldId.SIRSK_RM)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + tgtFld.Dan, tgtFld.Retu, False)
                 Else
                     'セット数
-                    tgtFld = .Fld(1)
+                    tgtFld = .Fld(fldId.SUR)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + tgtFld.Dan, tgtFld.Retu, True)
 
                     ' A negative quantity counts as non-zero and unlocks the row just like a
                     ' positive one.
                     If decSetSuu = 0 Then
                         '単価
-                        tgtFld = .Fld(2)
+                        tgtFld = .Fld(fldId.TANKA)
                         SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + tgtFld.Dan, tgtFld.Retu, False)
 
                         '原単価
-                        tgtFld = .Fld(3)
+                        tgtFld = .Fld(fldId.GENTANKA)
                         SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + tgtFld.Dan, tgtFld.Retu, False)
 
                         '備考
-                        tgtFld = .Fld(4)
+                        tgtFld = .Fld(fldId.BIKOU)
                         SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + tgtFld.Dan, tgtFld.Retu, False)
 
                         '仕入先
-                        tgtFld = .Fld(5)
+                        tgtFld = .Fld(fldId.SIRSK_RM)
                         SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + tgtFld.Dan, tgtFld.Retu, False)
                     Else
                         '単価
-                        tgtFld = .Fld(2)
+                        tgtFld = .Fld(fldId.TANKA)
                         SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + tgtFld.Dan, tgtFld.Retu, True)
 
                         '原単価
-                        tgtFld = .Fld(3)
+                        tgtFld = .Fld(fldId.GENTANKA)
                         SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + tgtFld.Dan, tgtFld.Retu, True)
 
                         '備考
-                        tgtFld = .Fld(4)
+                        tgtFld = .Fld(fldId.BIKOU)
                         SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + tgtFld.Dan, tgtFld.Retu, True)
 
                         '仕入先
-                        tgtFld = .Fld(5)
+                        tgtFld = .Fld(fldId.SIRSK_RM)
                         SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + tgtFld.Dan, tgtFld.Retu, True)
                     End If
                 End If
@@ -1870,7 +1870,7 @@ Public Class FRM_D53_005
                 ' Numbers every row start, including the trailing blank row. Example: RowCount 4
                 ' with DanSuu 1 gives headers 1 to 4.
                 For ii As Integer = 0 To (spd1_Main.RowCount - 1) - .DanSuu + 1 Step .DanSuu
-                    tgtFld = .Fld(0)
+                    tgtFld = .Fld(fldId.SEIBI_NM)
                     intRowNo += 1
                     spd1_Main.RowHeader.Cells(ii, 0).Value = intRowNo
                 Next
@@ -2140,13 +2140,13 @@ Public Class FRM_D53_005
 
                     FirstDan = ii * .DanSuu
 
-                    Call SpdComm.SetCellValue_String(spd1_Main, FirstDan + .Fld(0).Dan, .Fld(0).Retu, PI_Bd(ii).SeibiNm)    '品名
-                    Call SpdComm.SetCellValue_Decimal(spd1_Main, FirstDan + .Fld(1).Dan, .Fld(1).Retu, PI_Bd(ii).Sur)         '数量
-                    Call SpdComm.SetCellValue_Decimal(spd1_Main, FirstDan + .Fld(2).Dan, .Fld(2).Retu, PI_Bd(ii).Tanka)      '単価
-                    Call SpdComm.SetCellValue_Decimal(spd1_Main, FirstDan + .Fld(3).Dan, .Fld(3).Retu, PI_Bd(ii).Gentanka)   '原単価
-                    Call SpdComm.SetCellValue_String(spd1_Main, FirstDan + .Fld(4).Dan, .Fld(4).Retu, PI_Bd(ii).Bikou)       '備考
-                    Call SpdComm.SetCellValue_String(spd1_Main, FirstDan + .Fld(6).Dan, .Fld(6).Retu, PI_Bd(ii).SirskCd)     '仕入先コード(非表示)
-                    Call SpdComm.SetCellValue_String(spd1_Main, FirstDan + .Fld(5).Dan, .Fld(5).Retu, PI_Bd(ii).SirskRm)     '仕入先名
+                    Call SpdComm.SetCellValue_String(spd1_Main, FirstDan + .Fld(fldId.SEIBI_NM).Dan, .Fld(fldId.SEIBI_NM).Retu, PI_Bd(ii).SeibiNm)    '品名
+                    Call SpdComm.SetCellValue_Decimal(spd1_Main, FirstDan + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu, PI_Bd(ii).Sur)         '数量
+                    Call SpdComm.SetCellValue_Decimal(spd1_Main, FirstDan + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu, PI_Bd(ii).Tanka)      '単価
+                    Call SpdComm.SetCellValue_Decimal(spd1_Main, FirstDan + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu, PI_Bd(ii).Gentanka)   '原単価
+                    Call SpdComm.SetCellValue_String(spd1_Main, FirstDan + .Fld(fldId.BIKOU).Dan, .Fld(fldId.BIKOU).Retu, PI_Bd(ii).Bikou)       '備考
+                    Call SpdComm.SetCellValue_String(spd1_Main, FirstDan + .Fld(fldId.SIRSK_CD).Dan, .Fld(fldId.SIRSK_CD).Retu, PI_Bd(ii).SirskCd)     '仕入先コード(非表示)
+                    Call SpdComm.SetCellValue_String(spd1_Main, FirstDan + .Fld(fldId.SIRSK_RM).Dan, .Fld(fldId.SIRSK_RM).Retu, PI_Bd(ii).SirskRm)     '仕入先名
 
                     ' Locks depend on the values just written, so this runs after them.
                     SpdSetCellState_OneLine(FirstDan)
@@ -2191,7 +2191,7 @@ Public Class FRM_D53_005
                 With spd1
                     ' The active cell chosen from the frozen counts above is replaced by the first
                     ' field of row 0, where the editor opens.
-                    With m_SpdInfo.Fld(0)
+                    With m_SpdInfo.Fld(fldId.SEIBI_NM)
                         m_curRow = 0 + .Dan
                         m_curCol = .Retu
                     End With
@@ -2243,12 +2243,12 @@ Public Class FRM_D53_005
             With m_SpdInfo
                 ' Clearing the name also empties quantity, prices, note and both supplier fields,
                 ' so no stale values stay on the row.
-                Call SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(1).Dan, .Fld(1).Retu, 0)    'セット数
-                Call SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(2).Dan, .Fld(2).Retu, 0)    '単価
-                Call SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(3).Dan, .Fld(3).Retu, 0)    '原単価
-                Call SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(4).Dan, .Fld(4).Retu, "")    '備考
-                Call SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(6).Dan, .Fld(6).Retu, "")    '仕入先コード(非表示)
-                Call SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(5).Dan, .Fld(5).Retu, "")    '仕入先
+                Call SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu, 0)    'セット数
+                Call SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu, 0)    '単価
+                Call SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu, 0)    '原単価
+                Call SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.BIKOU).Dan, .Fld(fldId.BIKOU).Retu, "")    '備考
+                Call SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SIRSK_CD).Dan, .Fld(fldId.SIRSK_CD).Retu, "")    '仕入先コード(非表示)
+                Call SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SIRSK_RM).Dan, .Fld(fldId.SIRSK_RM).Retu, "")    '仕入先
 
                 ' The same last-row rule as SpdInput_On_SeibiNm_Input.
                 If PI_FirstRow = spd1_Main.RowCount - m_SpdInfo.DanSuu Then
@@ -2340,13 +2340,13 @@ Public Class FRM_D53_005
 
                     WW_SeibiInfo.Initialize()
 
-                    WW_SeibiInfo.HIN_NM = SpdComm.GetCellValue_String(spd1_Main, JJ + .Fld(0).Dan, .Fld(0).Retu)                '品名
-                    WW_SeibiInfo.SUR = SpdComm.GetCellValue_Decimal(spd1_Main, JJ + .Fld(1).Dan, .Fld(1).Retu)          '数量
-                    WW_SeibiInfo.TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, JJ + .Fld(2).Dan, .Fld(2).Retu)                '単価
-                    WW_SeibiInfo.GENTANKA = SpdComm.GetCellValue_Decimal(spd1_Main, JJ + .Fld(3).Dan, .Fld(3).Retu)          '原単価
-                    WW_SeibiInfo.BIKOU = SpdComm.GetCellValue_String(spd1_Main, JJ + .Fld(4).Dan, .Fld(4).Retu)                '備考
-                    WW_SeibiInfo.SIRSK_CD = SpdComm.GetCellValue_String(spd1_Main, JJ + .Fld(6).Dan, .Fld(6).Retu)              '仕入先コード
-                    WW_SeibiInfo.Sirsk_SIRSK_RM = SpdComm.GetCellValue_String(spd1_Main, JJ + .Fld(5).Dan, .Fld(5).Retu)              '仕入先名
+                    WW_SeibiInfo.HIN_NM = SpdComm.GetCellValue_String(spd1_Main, JJ + .Fld(fldId.SEIBI_NM).Dan, .Fld(fldId.SEIBI_NM).Retu)                '品名
+                    WW_SeibiInfo.SUR = SpdComm.GetCellValue_Decimal(spd1_Main, JJ + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)          '数量
+                    WW_SeibiInfo.TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, JJ + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu)                '単価
+                    WW_SeibiInfo.GENTANKA = SpdComm.GetCellValue_Decimal(spd1_Main, JJ + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu)          '原単価
+                    WW_SeibiInfo.BIKOU = SpdComm.GetCellValue_String(spd1_Main, JJ + .Fld(fldId.BIKOU).Dan, .Fld(fldId.BIKOU).Retu)                '備考
+                    WW_SeibiInfo.SIRSK_CD = SpdComm.GetCellValue_String(spd1_Main, JJ + .Fld(fldId.SIRSK_CD).Dan, .Fld(fldId.SIRSK_CD).Retu)              '仕入先コード
+                    WW_SeibiInfo.Sirsk_SIRSK_RM = SpdComm.GetCellValue_String(spd1_Main, JJ + .Fld(fldId.SIRSK_RM).Dan, .Fld(fldId.SIRSK_RM).Retu)              '仕入先名
 
                     ' Rows with quantity 0 are dropped, including price-list rows never given a
                     ' quantity. Negative quantities are kept and summed with their sign.
