@@ -67,7 +67,7 @@ Partial Public Class FRM_FK02_001
             '初期起動時のsql
             m_iniSql = FK02.gstrFK02_Sql
             'フォームの幅（縦幅の調整用）
-            m_formHight = Me.Height
+            m_formHeight = Me.Height
             '商品詳細パートの幅
             m_syosaiHight = grpHinSyosai.Height
 
