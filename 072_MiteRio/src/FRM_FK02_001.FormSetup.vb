@@ -69,7 +69,7 @@ Partial Public Class FRM_FK02_001
             'フォームの幅（縦幅の調整用）
             m_formHeight = Me.Height
             '商品詳細パートの幅
-            m_syosaiHight = grpHinSyosai.Height
+            m_syosaiHeight = grpHinSyosai.Height
 
 
             ' The list starts with no rows until a search runs.

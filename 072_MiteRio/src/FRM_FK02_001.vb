@@ -75,7 +75,7 @@ Partial Public Class FRM_FK02_001
     'メニュー選択状況による会計金額処理構成費表示フラグ(0=非表示・1=表示)
     Private m_init_SYOKEIHI_FL_CheckOn As Integer
     Private m_formHeight As Integer
-    Private m_syosaiHight As Integer
+    Private m_syosaiHeight As Integer
 
 
     Private m_dtHinMulti As System.Data.DataTable
