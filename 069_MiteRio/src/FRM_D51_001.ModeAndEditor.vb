@@ -315,7 +315,7 @@ Partial Public Class FRM_D51_001
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub SetEditor()
-        Dim PI_FldIdx As Integer
+        Dim wFldIdx As Integer
         Dim P_ErrMsg As String = ""
         Try
             If m_curRow >= 0 AndAlso m_curCol >= 0 Then
@@ -324,9 +324,9 @@ Partial Public Class FRM_D51_001
                 If SpdComm.GetCellState_Editable(spd1_Main, m_curRow, m_curCol) Then
 
                     'スプレッドの項目Idxを取得
-                    SpdComm2.GetSpdFldIdx(m_SpdInfo, m_curRow, m_curCol, PI_FldIdx, 0)
+                    SpdComm2.GetSpdFldIdx(m_SpdInfo, m_curRow, m_curCol, wFldIdx, 0)
 
-                    Select Case PI_FldIdx
+                    Select Case wFldIdx
 
                         Case cFldIdx_TankaSur
                             '単価（総数量）
@@ -395,7 +395,7 @@ Partial Public Class FRM_D51_001
             If Not m_curEditor Is Nothing Then
                 ' The field index stored here is read back by CellUpdateFromEditor. An editor
                 ' without a numeric Tag is rejected there with an error message.
-                m_curEditor.Tag = PI_FldIdx
+                m_curEditor.Tag = wFldIdx
             End If
 
         Catch ex As Exception
