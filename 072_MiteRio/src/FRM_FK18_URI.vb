@@ -832,7 +832,7 @@ Public Class FRM_FK18_URI
     ''' <remarks></remarks>
     Private Sub SearchData()
         Dim strMsg As String = ""       'エラーメッセージ
-        Dim PO_FocusCtl As Control = Nothing
+        Dim wFocusCtl As Control = Nothing
         Dim blnRet As Boolean = False
         Try
             ' Every path must re-enable the form: either the failure branch of Finally below, or
@@ -842,7 +842,7 @@ Public Class FRM_FK18_URI
             spd1_Main.RowCount = 0
 
             '入力チェック
-            If ErrCheck_Joken(PO_FocusCtl, strMsg) <> 0 Then
+            If ErrCheck_Joken(wFocusCtl, strMsg) <> 0 Then
                 Exit Try
             End If
 
@@ -885,10 +885,10 @@ Public Class FRM_FK18_URI
                 Me.Enabled = True
                 Try
                     'フォーカスを移す
-                    If Not PO_FocusCtl Is Nothing AndAlso PO_FocusCtl.Enabled = True Then
-                        PO_FocusCtl.Focus()
+                    If Not wFocusCtl Is Nothing AndAlso wFocusCtl.Enabled = True Then
+                        wFocusCtl.Focus()
                     End If
-                    PO_FocusCtl = Nothing
+                    wFocusCtl = Nothing
                 Catch ex As Exception
                 End Try
 
