@@ -762,18 +762,18 @@ NextLoop:
                     typHenk.HENK_SUR = CDec(Rows(wi).Item("HENK_SUR"))
                     typHenk.SOUKO_CD = CStr(Rows(wi).Item("SOUKO_CD"))
                     '出荷データ№で検索
-                    Dim tyrSyukka As New CLS_D08_Syukka.gtypSyukka
+                    Dim typSyukka As New CLS_D08_Syukka.gtypSyukka
                     ' Each shipment is read again by its number so that the full shipment record
                     ' is attached to the return record. If any read fails, the build stops, and
                     ' m_HenkNew keeps only the records added before it.
-                    w_Ret2 = m_clsSyukka.GetOneDenpyo(CInt(Rows(wi).Item("SYUKKA_DATA_NO")), tyrSyukka, PO_ErrMsg)
+                    w_Ret2 = m_clsSyukka.GetOneDenpyo(CInt(Rows(wi).Item("SYUKKA_DATA_NO")), typSyukka, PO_ErrMsg)
                     If w_Ret2 <> C_RET_NOERR Then
                         If w_Ret2 = C_LOGIC_NOTFOUND Then
                             PO_ErrMsg = "出荷データの取得に失敗しました。出荷データNo[" & CInt(Rows(wi).Item("SYUKKA_DATA_NO")) & "] "
                         End If
                         Exit Try
                     End If
-                    typHenk.D08_Syukka = tyrSyukka
+                    typHenk.D08_Syukka = typSyukka
                     typHenk.D54_BIKOU = CStr(Rows(wi).Item("D54_BIKOU"))
                     typHenk.D54_LEASE_END_AKA_FL = CInt(Rows(wi).Item("D54_LEASE_END_AKA_FL"))
                     typHenk.UniqueKey = CInt(Rows(wi).Item("UniqueKey"))
