@@ -357,13 +357,13 @@ Partial Public Class FRM_D53_001
                     KENSYU_MEISAI = Me.m_SpdHideFldLst(iHideIdx)
 
                     '中古行の摘要チェック
-                    Dim uhiden As Boolean = False
+                    Dim bDelChk As Boolean = False
                     With .Fld(0)
-                        uhiden = SpdComm.GetCellValue_Boolean(Me.spd1_Main, currentRow + .Dan, .Retu)
+                        bDelChk = SpdComm.GetCellValue_Boolean(Me.spd1_Main, currentRow + .Dan, .Retu)
                     End With
 
                     ' Rows whose Fld(0) cell is True skip every per-row check.
-                    If uhiden = False Then
+                    If bDelChk = False Then
 
                         '今回返却数
                         With .Fld(10)
