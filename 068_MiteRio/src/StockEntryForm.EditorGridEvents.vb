@@ -648,15 +648,15 @@ Partial Public Class StockEntryForm
     ''' <remarks></remarks>
     Private Sub ItemSpread_ButtonClicked(ByVal sender As Object, ByVal e As FarPoint.Win.Spread.EditorNotifyEventArgs) Handles ItemSpread.ButtonClicked
         Dim nTmpKoumo As Integer
-        Dim nTmpIdx As Integer
+        Dim nFirstRow As Integer
 
-        ' Converts the clicked sheet cell into a field number and a record index.
-        SpdComm2.GetSpdFldIdx(m_SpdInfo, e.Row, e.Column, nTmpKoumo, nTmpIdx)
+        ' Converts the clicked sheet cell into a field number and its record's first row.
+        SpdComm2.GetSpdFldIdx(m_SpdInfo, e.Row, e.Column, nTmpKoumo, nFirstRow)
 
         Select Case nTmpKoumo
             Case 0
                 ' Field 0 toggles the record's delete check, then enables the update button.
-                SpdInput_On_DelChk(nTmpIdx)
+                SpdInput_On_DelChk(nFirstRow)
 
                 Me.ChangeKosinBtnStateToCanUse()
 
