@@ -647,13 +647,13 @@ Partial Public Class StockEntryForm
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub ItemSpread_ButtonClicked(ByVal sender As Object, ByVal e As FarPoint.Win.Spread.EditorNotifyEventArgs) Handles ItemSpread.ButtonClicked
-        Dim nTmpKoumo As Integer
+        Dim nFldIdx As Integer
         Dim nFirstRow As Integer
 
         ' Converts the clicked sheet cell into a field number and its record's first row.
-        SpdComm2.GetSpdFldIdx(m_SpdInfo, e.Row, e.Column, nTmpKoumo, nFirstRow)
+        SpdComm2.GetSpdFldIdx(m_SpdInfo, e.Row, e.Column, nFldIdx, nFirstRow)
 
-        Select Case nTmpKoumo
+        Select Case nFldIdx
             Case 0
                 ' Field 0 toggles the record's delete check, then enables the update button.
                 SpdInput_On_DelChk(nFirstRow)
