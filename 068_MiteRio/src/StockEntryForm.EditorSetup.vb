@@ -221,7 +221,7 @@ Partial Public Class StockEntryForm
     ''' </summary>
     ''' <remarks>指定されたセルに適したエディタを決定</remarks>
     Private Sub SetEditor()
-        Dim sFldName As Integer
+        Dim sFldIdx As Integer
         Dim sFldDan As Integer
         Dim sMaxDan As Integer
         Dim CellEditable As Boolean
@@ -248,7 +248,7 @@ Partial Public Class StockEntryForm
                 Exit Sub
             End If
 
-            Call SpdComm2.GetSpdFldIdx(m_SpdInfo, m_curRow, m_curCol, sFldName, sFldDan)
+            Call SpdComm2.GetSpdFldIdx(m_SpdInfo, m_curRow, m_curCol, sFldIdx, sFldDan)
             CellEditable = SpdComm.GetCellState_Editable(spd1_Main, m_curRow, m_curCol)
 
 
@@ -263,7 +263,7 @@ Partial Public Class StockEntryForm
             ' for field 5.
             sDenkuCd = SpdComm.GetCellValue_String(spd1_Main, sMaxDan + m_SpdInfo.Fld(31).Dan, m_SpdInfo.Fld(31).Retu)
 
-            Select Case sFldName
+            Select Case sFldIdx
 
 
                 Case 1
@@ -567,7 +567,7 @@ Partial Public Class StockEntryForm
             ' The tag carries the field number of the cell this editor belongs to.
             If m_curEditor IsNot Nothing Then
                 'TAG に項目№を設定しておく
-                m_curEditor.Tag = sFldName
+                m_curEditor.Tag = sFldIdx
             End If
 
         Catch ex As Exception
@@ -588,7 +588,7 @@ Partial Public Class StockEntryForm
     ''' <remarks>セルの状態をエディタに渡す</remarks>
     Private Sub EditorUpdateFromCell()
 
-        Dim sFldName As Integer     '項目№
+        Dim sFldIdx As Integer     '項目№
         Dim sFldDan As Integer      '段
 
         Dim sIdx As Integer = 0
@@ -612,7 +612,7 @@ Partial Public Class StockEntryForm
                 Exit Sub
             End If
 
-            SpdComm2.GetSpdFldIdx(m_SpdInfo, m_curRow, m_curCol, sFldName, sFldDan)
+            SpdComm2.GetSpdFldIdx(m_SpdInfo, m_curRow, m_curCol, sFldIdx, sFldDan)
 
             ' The slip code of the record selects the 伝区 master row, whose sign settings decide
             ' the sign rule below.
@@ -629,7 +629,7 @@ Partial Public Class StockEntryForm
 
                 Case "Ctl_GcColorNum"
                     Kng = SpdComm.GetCellValue_Decimal(spd1_Main, m_curRow, m_curCol)
-                    Select Case sFldName
+                    Select Case sFldIdx
 
                         Case 7, 8, 9, 10, 11
 
@@ -695,7 +695,7 @@ Partial Public Class StockEntryForm
                 Case "Ctl_GcColorCombo"
 
 
-                    Select Case sFldName
+                    Select Case sFldIdx
 
                         Case 1
                             sIdx = sDenkuIdx
