@@ -668,11 +668,11 @@ Partial Public Class StockEntryForm
                                 ' allowed, and -1 × -1 gives 1, so both signs are allowed. If
                                 ' either sign is 0 the product is 0, and the amount's own KNG_FUGO
                                 ' is used instead.
-                                Dim sTemp As Integer = m_Denku(sDenkuIdx).SUR_FUGO _
+                                Dim kngFugo As Integer = m_Denku(sDenkuIdx).SUR_FUGO _
                                                     * m_Denku(sDenkuIdx).TANKA_FUGO
-                                If sTemp = 0 Then sTemp = m_Denku(sDenkuIdx).KNG_FUGO
+                                If kngFugo = 0 Then kngFugo = m_Denku(sDenkuIdx).KNG_FUGO
 
-                                If sTemp = -1 AndAlso Kng <= 0 Then
+                                If kngFugo = -1 AndAlso Kng <= 0 Then
                                     sFugou = ValueSignControl.Negative
                                 Else
                                     sFugou = ValueSignControl.Both
