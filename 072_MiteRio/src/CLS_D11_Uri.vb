@@ -2607,7 +2607,7 @@ PROC_EXIT:
                 ' passed.
                 inData = PI_JDataMeiSeq(i).Split(CChar(","))
                 sql.Length = 0
-                sql.AppendLine("UPDATE D07_JYU_BD SET SYUKKA_FL =" & CInt(0) & " ")
+                sql.AppendLine("UPDATE D07_JYU_BD SET SYUKKA_FL =" & CInt(genmSyukkaFl.Mi) & " ")
                 sql.AppendLine("WHERE ")
                 sql.AppendLine("JDATA_NO =" & CInt(inData(0)) & " AND  ")
                 If CInt(inData(1)) <> 0 Then
@@ -2650,9 +2650,9 @@ PROC_EXIT:
                 ' Lines whose shipped quantity is still below the ordered quantity get 2 and the
                 ' rest get 1. For example, with INSU 10, shipped 4 gives 2 and shipped 10 or 12
                 ' gives 1. Any non-null difference is caught by one of these two branches.
-                sql.AppendLine("WHEN (D07.INSU - JSR.URI_INSU) > 0  THEN " & CInt(2) & " ")
-                sql.AppendLine("WHEN (D07.INSU - JSR.URI_INSU) <= 0  THEN " & CInt(1) & " ")
-                sql.AppendLine("WHEN (D07.INSU - JSR.URI_INSU) = D07.INSU  THEN " & CInt(0) & " ")
+                sql.AppendLine("WHEN (D07.INSU - JSR.URI_INSU) > 0  THEN " & CInt(genmSyukkaFl.Itibu) & " ")
+                sql.AppendLine("WHEN (D07.INSU - JSR.URI_INSU) <= 0  THEN " & CInt(genmSyukkaFl.All) & " ")
+                sql.AppendLine("WHEN (D07.INSU - JSR.URI_INSU) = D07.INSU  THEN " & CInt(genmSyukkaFl.Mi) & " ")
                 sql.AppendLine("END AS SYUKKA_FL ")
                 sql.AppendLine("FROM ( ")
                 sql.AppendLine("SELECT  ")
@@ -2726,7 +2726,7 @@ PROC_EXIT:
                 sql.AppendLine("D07.JDATA_NO,　")
                 sql.AppendLine("D07.JMEI_SEQ,　")
                 ' A fully shipped line (SYUKKA_FL 1) gives YUKO_FL 0. Any other flag gives 1.
-                sql.AppendLine("CASE D07.SYUKKA_FL WHEN " & CInt(1) & " THEN 0 　")
+                sql.AppendLine("CASE D07.SYUKKA_FL WHEN " & CInt(genmSyukkaFl.All) & " THEN 0 　")
                 sql.AppendLine("ELSE 1 END AS YUKO_FL　")
                 sql.AppendLine("FROM D07_JYU_BD AS D07　")
                 sql.AppendLine("WHERE 　")
