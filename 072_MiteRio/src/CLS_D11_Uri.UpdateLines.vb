@@ -114,7 +114,7 @@ Partial Public Class CLS_D11_Uri
             ' Only rows with GYO_SYU_FL 0 are matched, so this method never touches basic-fee
             ' sub-lines. An MEI_SEQ that exists only as a sub-line updates nothing and ends in
             ' the "no data" message.
-            strSQL.AppendLine(" GYO_SYU_FL = " & CStr(0) & " AND ")
+            strSQL.AppendLine(" GYO_SYU_FL = " & CStr(genmGyoSyuFl.NrmLine) & " AND ")
             strSQL.AppendLine(" KAISYA_CD = '" & Replace(PI_KaisyaCd, "'", "''") & "' ")
             'SQLの実行
             lngResult = m_Com01.RunSql(strSQL.ToString, lngRecCount)
@@ -127,7 +127,7 @@ Partial Public Class CLS_D11_Uri
                     PO_ErrMsg = "他で処理中のため、更新処理ができませんでした。" & _
                                 vbCrLf & "(売上データボディ" & ChrW(12288) & "データNo[" & PI_DataNo & "]" & _
                                 ChrW(12288) & "明細SEQ[" & PI_BdStruct.MEI_SEQ & "]" & _
-                                ChrW(12288) & "行種類フラグ[" & CStr(0) & "])"
+                                ChrW(12288) & "行種類フラグ[" & CStr(genmGyoSyuFl.NrmLine) & "])"
                     ' Exit Try skips the assignment of 0, so the method returns -255 with the
                     ' lock message set.
                     Exit Try
@@ -136,7 +136,7 @@ Partial Public Class CLS_D11_Uri
                     PO_ErrMsg = "売上データボディの更新に失敗しました。" & _
                                 vbCrLf & "(売上データボディ" & ChrW(12288) & "データNo[" & PI_DataNo & "]" & _
                                 ChrW(12288) & "明細SEQ[" & PI_BdStruct.MEI_SEQ & "]" & _
-                                ChrW(12288) & "行種類フラグ[" & CStr(0) & "])"
+                                ChrW(12288) & "行種類フラグ[" & CStr(genmGyoSyuFl.NrmLine) & "])"
                     Exit Try
             End Select
             ' Zero updated rows counts as failure. The method returns -255 with a message
@@ -146,7 +146,7 @@ Partial Public Class CLS_D11_Uri
                 PO_ErrMsg = "更新データがありませんでした。" & _
                             vbCrLf & "(売上データボディ" & ChrW(12288) & "データNo[" & PI_DataNo & "]" & _
                             ChrW(12288) & "明細SEQ[" & PI_BdStruct.MEI_SEQ & "]" & _
-                            ChrW(12288) & "行種類フラグ[" & CStr(0) & "])"
+                            ChrW(12288) & "行種類フラグ[" & CStr(genmGyoSyuFl.NrmLine) & "])"
                 Exit Try
             End If
 
