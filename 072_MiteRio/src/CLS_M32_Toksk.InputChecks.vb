@@ -63,7 +63,7 @@ Partial Public Class CLS_M32_Toksk
             ' Only other customers that are parents (OYA_FL = 1) and in use (SIYO_KBN = 1) count
             ' as a clash; children and disabled customers may share the same sub-code.
             strSQL &= " OYA_FL = " & CStr(FKDef.genmOyaFl.Oya) & " AND "
-            strSQL &= " SIYO_KBN = " & CStr(1) & " AND "
+            strSQL &= " SIYO_KBN = " & CStr(FKDef.genmSiyoKbn.SiyoOn) & " AND "
             strSQL &= " DAIJIN_HJO = '" & Com06.Com06_ForSql(PI_Hjo, False) & "' AND "
             strSQL &= " KAISYA_CD = '" & Com06.Com06_ForSql(FK01.gstrKaiCd, False) & "' "
             strSQL &= "ORDER BY TOKSK_CD "
