@@ -276,7 +276,7 @@ Public Class FRM_FK21_001
                 End If
             End If
 
-            RefreshCarendar(strInitFocusDate)
+            RefreshCalendar(strInitFocusDate)
             ' The calendar was built without error, so OK can be enabled.
             btnOk.Enabled = True
 
@@ -400,7 +400,7 @@ Public Class FRM_FK21_001
         Else
             m_nCurrentMonth -= 1
         End If
-        RefreshCarendar()
+        RefreshCalendar()
     End Sub
 
     Private Sub lblNext_Click(sender As Object, e As EventArgs) Handles lblNext.Click
@@ -411,7 +411,7 @@ Public Class FRM_FK21_001
         Else
             m_nCurrentMonth += 1
         End If
-        RefreshCarendar()
+        RefreshCalendar()
 
     End Sub
 
@@ -493,7 +493,7 @@ Public Class FRM_FK21_001
     ''' in OFF_YMD_Lst and writes the grid to the sheet. On failure the calendar is hidden and OK
     ''' disabled.
     ''' </summary>
-    Private Sub RefreshCarendar(Optional ByVal PI_InitFocusDate As String = "")
+    Private Sub RefreshCalendar(Optional ByVal PI_InitFocusDate As String = "")
 
         Dim strErrMsg As String = ""
         ' This is the first day of the displayed month.
@@ -756,7 +756,7 @@ Public Class FRM_FK21_001
                     With FK21.m_SansyoInfo
                         Dim bIsInserted As Boolean = False
                         ' The new date goes in before the first entry greater than it, which keeps
-                        ' the list ascending for the range check in RefreshCarendar. Adding day 10
+                        ' the list ascending for the range check in RefreshCalendar. Adding day 10
                         ' to a list of day 5 and day 20 inserts it at index 1. A date later than
                         ' all entries is appended.
                         For ii As Integer = 0 To .OFF_YMD_Lst.Count - 1
