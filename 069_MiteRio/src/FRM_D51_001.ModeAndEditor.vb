@@ -13,7 +13,7 @@ Partial Public Class FRM_D51_001
     '《スプレッドの情報(項目配置や型等)》
     '《カレントセル情報（列番号や行番号）》
     '《エディターを持つ項目のIdx（fldId：棚卸数量・棚卸重量・備考）》
-    Private Const cFldIdx_TankaSur As Integer = fldId.TANA_SUR
+    Private Const cFldIdx_TanaSur As Integer = fldId.TANA_SUR
     Private Const cFldIdx_TankaJur As Integer = fldId.TANA_JUR
     Private Const cFldIdx_ShohinNm As Integer = fldId.BIKOU
 
@@ -328,7 +328,7 @@ Partial Public Class FRM_D51_001
 
                     Select Case wFldIdx
 
-                        Case cFldIdx_TankaSur
+                        Case cFldIdx_TanaSur
                             '単価（総数量）
                             With txtEditorNum
                                 ' txtEditorNum is shared by both unit price fields. Range, digits,
@@ -579,9 +579,9 @@ Partial Public Class FRM_D51_001
             If P_blnDataModified = False Then Exit Sub
 
             Select Case P_intColTag
-                Case cFldIdx_TankaSur
+                Case cFldIdx_TanaSur
                     '単価（総数量）
-                    With m_SpdInfo.Fld(cFldIdx_TankaSur)
+                    With m_SpdInfo.Fld(cFldIdx_TanaSur)
                         SpdComm.SetCellValue_Decimal(spd1_Main, P_intDanTop + .Dan, .Retu, P_decGenkaTanka, P_blnChanged)
                         ' The quantity recalculation runs only when the stored value actually
                         ' differs, not merely when the editor was touched.
