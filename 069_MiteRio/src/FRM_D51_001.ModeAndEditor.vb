@@ -14,7 +14,7 @@ Partial Public Class FRM_D51_001
     '《カレントセル情報（列番号や行番号）》
     '《エディターを持つ項目のIdx（fldId：棚卸数量・棚卸重量・備考）》
     Private Const cFldIdx_TanaSur As Integer = fldId.TANA_SUR
-    Private Const cFldIdx_TankaJur As Integer = fldId.TANA_JUR
+    Private Const cFldIdx_TanaJur As Integer = fldId.TANA_JUR
     Private Const cFldIdx_ShohinNm As Integer = fldId.BIKOU
 
     '《モード情報》
@@ -344,7 +344,7 @@ Partial Public Class FRM_D51_001
                             End With
                             m_curEditor = txtEditorNum
 
-                        Case cFldIdx_TankaJur
+                        Case cFldIdx_TanaJur
                             '単価（重量）
                             With txtEditorNum
                                 .orgMinValue = -9999999
@@ -590,9 +590,9 @@ Partial Public Class FRM_D51_001
                         End If
                     End With
 
-                Case cFldIdx_TankaJur
+                Case cFldIdx_TanaJur
                     '単価（重量）
-                    With m_SpdInfo.Fld(cFldIdx_TankaJur)
+                    With m_SpdInfo.Fld(cFldIdx_TanaJur)
                         SpdComm.SetCellValue_Decimal(spd1_Main, P_intDanTop + .Dan, .Retu, P_decGenkaTanka, P_blnChanged)
                         If P_blnChanged = True Then 'SetCellValueで値が変化したか判断
                             Call SpdInput_On_TanaJur(P_intDanTop)
