@@ -15,7 +15,7 @@ Partial Public Class FRM_D51_001
     '《エディターを持つ項目のIdx（fldId：棚卸数量・棚卸重量・備考）》
     Private Const cFldIdx_TanaSur As Integer = fldId.TANA_SUR
     Private Const cFldIdx_TanaJur As Integer = fldId.TANA_JUR
-    Private Const cFldIdx_ShohinNm As Integer = fldId.BIKOU
+    Private Const cFldIdx_Bikou As Integer = fldId.BIKOU
 
     '《モード情報》
 
@@ -356,7 +356,7 @@ Partial Public Class FRM_D51_001
                             End With
                             m_curEditor = txtEditorNum
 
-                        Case cFldIdx_ShohinNm
+                        Case cFldIdx_Bikou
                             '商品名
                             With txtEditorStr_Nm
                                 ' The name editor is shared in the same way. Length, format,
@@ -599,7 +599,7 @@ Partial Public Class FRM_D51_001
                         End If
                     End With
 
-                Case cFldIdx_ShohinNm
+                Case cFldIdx_Bikou
                     '商品名
                     With m_SpdInfo.Fld(P_intColTag)
                         ' A name change runs no recalculation. It only affects the row state and
