@@ -686,10 +686,10 @@ Partial Public Class FRM_FK02_001
 #Region "検索ボタンクリック btnSearch_Click"
     ''' <summary>
     ''' Only the product mode validates the three checkbox pairs. A failed check exits before the
-    ''' form is disabled, so the dialog stays usable and the message shows in Finally. PI_SesrchTop
+    ''' form is disabled, so the dialog stays usable and the message shows in Finally. PI_SearchTop
     ''' is True for F1 (row limit applies) and False for F4 (no limit).
     ''' </summary>
-    Private Sub btnSearch_Click(sender As Object, e As EventArgs, Optional PI_SesrchTop As Boolean = True)
+    Private Sub btnSearch_Click(sender As Object, e As EventArgs, Optional PI_SearchTop As Boolean = True)
 
         Dim strMsg As String = ""
         Try
@@ -725,7 +725,7 @@ Partial Public Class FRM_FK02_001
 
             ' A limit of 0 means no limit and clears the label. For example, a setting of 1000
             ' shows "上位1,000件まで表示".
-            If PI_SesrchTop = True Then
+            If PI_SearchTop = True Then
                 '上位件数を設定
                 gstrFK02_Top = FK01.gunyMST_SEARCH_TOP
                 If gstrFK02_Top = 0 Then

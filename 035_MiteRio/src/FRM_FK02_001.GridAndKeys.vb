@@ -671,7 +671,7 @@ PROC_EXIT:
         btnSearch_Click(Nothing, Nothing, False)
     End Sub
 
-    Private Sub btnSearch_Click(sender As Object, e As EventArgs, Optional PI_SesrchTop As Boolean = True) Handles btnSearch.Click
+    Private Sub btnSearch_Click(sender As Object, e As EventArgs, Optional PI_SearchTop As Boolean = True) Handles btnSearch.Click
         Dim strErrMsg As String = ""
 
         Try
@@ -703,7 +703,7 @@ PROC_EXIT:
             ' must be set before RunWorkerAsync.
             FK02.genmFK02_Mode = m_iniFK02Mode
             FK02.gstrFK02_Sql = m_iniSql
-            If PI_SesrchTop Then
+            If PI_SearchTop Then
                 ' A cap of 0 means no limit and clears the label. A cap of 1000 shows
                 ' "上位1,000件まで表示".
                 FK02.gstrFK02_Top = FK01.gunyMST_SEARCH_TOP

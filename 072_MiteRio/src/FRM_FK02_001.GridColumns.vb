@@ -660,11 +660,11 @@ Partial Public Class FRM_FK02_001
     '
     '引数：(I ) sender Object : 呼出し先button
     '      (I ) e      EventArgs : イベント
-    '      (I ) PI_SesrchTop Boolean : 検索時処理件数制限
+    '      (I ) PI_SearchTop Boolean : 検索時処理件数制限
     '
     '戻値：なし
     '===============================================================
-    Private Sub btnSearch_Click(sender As Object, e As System.EventArgs, Optional PI_SesrchTop As Boolean = True) Handles btnSearch.Click
+    Private Sub btnSearch_Click(sender As Object, e As System.EventArgs, Optional PI_SearchTop As Boolean = True) Handles btnSearch.Click
         Dim strMsg As String = ""
 
         Try
@@ -691,7 +691,7 @@ Partial Public Class FRM_FK02_001
             FK02.gstrFK02_Sql = Me.m_iniSql
 
             '取得件数制限
-            If PI_SesrchTop Then
+            If PI_SearchTop Then
                 FK02.gstrFK02_Top = FK01.gunyMST_SEARCH_TOP
                 ' A configured limit of 0 means no limit, so the label is cleared.
                 If FK02.gstrFK02_Top = 0 Then

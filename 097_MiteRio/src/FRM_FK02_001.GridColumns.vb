@@ -543,16 +543,16 @@ Partial Public Class FRM_FK02_001
         lblHinBnrNm6.Text = ""
 
         '再検索
-        btnSearch_Click(Nothing, Nothing, PI_SesrchTop:=False)
+        btnSearch_Click(Nothing, Nothing, PI_SearchTop:=False)
 
     End Sub
 
     ''' <summary>
-    ''' Clicking the button calls this with the default PI_SesrchTop True, so the row limit applies;
+    ''' Clicking the button calls this with the default PI_SearchTop True, so the row limit applies;
     ''' F4 passes False to search without it. The closing Finally shows ErrMsg whenever it is
     ''' non-empty, so both the validation message and any exception reach the user in one place.
     ''' </summary>
-    Private Sub btnSearch_Click(sender As Object, e As EventArgs, Optional PI_SesrchTop As Boolean = True) Handles btnSearch.Click
+    Private Sub btnSearch_Click(sender As Object, e As EventArgs, Optional PI_SearchTop As Boolean = True) Handles btnSearch.Click
         Dim ErrMsg As String = ""
 
         Try
@@ -579,7 +579,7 @@ Partial Public Class FRM_FK02_001
             FK02.genmFK02_Mode = m_iniFK02Mode
             FK02.gstrFK02_Sql = m_iniSql
             '=================================================2021/05/26_9件_Start
-            If PI_SesrchTop = True Then
+            If PI_SearchTop = True Then
                 '表示件数
                 FK02.gstrFK02_Top = FK01.gunyMST_SEARCH_TOP
                 ' A shared limit of 0 means no limit, so the caption is cleared. For example, a
