@@ -185,22 +185,22 @@ Partial Public Class FRM_FK02_001
                     For Each QueryWordIt In PI_Bassui
                         If QueryWordIt <> "" Then
                             ' Each nonempty word adds its own AND condition, so a row must match
-                            ' every word. With m_TopWiidCard and the trailing % this gives LIKE
+                            ' every word. With m_TopWildCard and the trailing % this gives LIKE
                             ' '%AB%' when "含む" is chosen and LIKE 'AB%' otherwise. Single quotes
                             ' are doubled to stay inside the SQL literal.
-                            SqlWordTmp &= " AND (KO.KOZA_CD LIKE '" & Me.m_TopWiidCard & QueryWordIt.Replace("'", "''") & "%') "
+                            SqlWordTmp &= " AND (KO.KOZA_CD LIKE '" & Me.m_TopWildCard & QueryWordIt.Replace("'", "''") & "%') "
                         End If
                     Next
                 Case enmAimai.Km 'カナ検索
                     For Each QueryWordIt In PI_Bassui
                         If QueryWordIt <> "" Then
-                            SqlWordTmp &= " AND (KO.KANAMEIGI LIKE '" & Me.m_TopWiidCard & Com06.Com06_ForSql(QueryWordIt, False) & "%') "
+                            SqlWordTmp &= " AND (KO.KANAMEIGI LIKE '" & Me.m_TopWildCard & Com06.Com06_ForSql(QueryWordIt, False) & "%') "
                         End If
                     Next
                 Case enmAimai.Nm '名前参照
                     For Each QueryWordIt In PI_Bassui
                         If QueryWordIt <> "" Then
-                            SqlWordTmp &= " AND (KO.KOZA_NM LIKE '" & Me.m_TopWiidCard & QueryWordIt.Replace("'", "''") & "%')"
+                            SqlWordTmp &= " AND (KO.KOZA_NM LIKE '" & Me.m_TopWildCard & QueryWordIt.Replace("'", "''") & "%')"
                         End If
                     Next
             End Select
@@ -260,9 +260,9 @@ Partial Public Class FRM_FK02_001
 
             'ワイルドカードの設定
             If CBool(Me.Invoke(New Func(Of Boolean)(Function() radBasyoFukumu.Checked))) Then
-                m_TopWiidCard = "%"
+                m_TopWildCard = "%"
             Else
-                m_TopWiidCard = ""
+                m_TopWildCard = ""
             End If
 
             ' The search methods read the shared FK02 mode and SQL, so both are reset to the

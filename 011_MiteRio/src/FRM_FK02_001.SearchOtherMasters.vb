@@ -62,18 +62,18 @@ Partial Public Class FRM_FK02_001
                         If strWk <> "" Then
                             ' Each non-empty term adds its own LIKE, and these are joined by AND,
                             ' so a row must match every term. For example, the terms "AB" and "12"
-                            ' give two conditions, each being m_TopWiidCard, then the term, then
+                            ' give two conditions, each being m_TopWildCard, then the term, then
                             ' %. Empty terms are skipped, and an array with no non-empty term adds
                             ' no filter. Doubling the quote only escapes the literal; % or _ typed
                             ' in a term still act as LIKE wildcards.
-                            t_Where = t_Where & " AND (NN.NOUNYU_CD LIKE '" & m_TopWiidCard & strWk.Replace("'", "''") & "%') "
+                            t_Where = t_Where & " AND (NN.NOUNYU_CD LIKE '" & m_TopWildCard & strWk.Replace("'", "''") & "%') "
                         End If
                     Next
 
                 Case enmAimai.Km
                     For Each strWk As String In PI_Bassui
                         If strWk <> "" Then
-                            t_Where = t_Where & " AND (NN.NOUNYU_KM LIKE '" & m_TopWiidCard & strWk.Replace("'", "''") & "%') "
+                            t_Where = t_Where & " AND (NN.NOUNYU_KM LIKE '" & m_TopWildCard & strWk.Replace("'", "''") & "%') "
                         End If
                     Next
 
@@ -82,7 +82,7 @@ Partial Public Class FRM_FK02_001
                         If strWk <> "" Then
                             ' A term matches if either NM1 or NM2 matches, but each term is still
                             ' ANDed with the others.
-                            t_Where = t_Where & " AND ((NN.NOUNYU_NM1 LIKE '" & m_TopWiidCard & strWk.Replace("'", "''") & "%') OR (NN.NOUNYU_NM2 LIKE '" & m_TopWiidCard & strWk.Replace("'", "''") & "%'))"
+                            t_Where = t_Where & " AND ((NN.NOUNYU_NM1 LIKE '" & m_TopWildCard & strWk.Replace("'", "''") & "%') OR (NN.NOUNYU_NM2 LIKE '" & m_TopWildCard & strWk.Replace("'", "''") & "%'))"
                         End If
                     Next
             End Select
@@ -176,21 +176,21 @@ Partial Public Class FRM_FK02_001
                 Case enmAimai.Cd
                     For Each strWk As String In PI_Bassui
                         If strWk <> "" Then
-                            t_Where = t_Where & " AND (CS.CHOKUSO_CD LIKE '" & m_TopWiidCard & strWk.Replace("'", "''") & "%') "
+                            t_Where = t_Where & " AND (CS.CHOKUSO_CD LIKE '" & m_TopWildCard & strWk.Replace("'", "''") & "%') "
                         End If
                     Next
 
                 Case enmAimai.Km
                     For Each strWk As String In PI_Bassui
                         If strWk <> "" Then
-                            t_Where = t_Where & " AND (CS.CHOKUSO_KM LIKE '" & m_TopWiidCard & strWk.Replace("'", "''") & "%') "
+                            t_Where = t_Where & " AND (CS.CHOKUSO_KM LIKE '" & m_TopWildCard & strWk.Replace("'", "''") & "%') "
                         End If
                     Next
 
                 Case enmAimai.Nm
                     For Each strWk As String In PI_Bassui
                         If strWk <> "" Then
-                            t_Where = t_Where & " AND ((CS.CHOKUSO_NM1 LIKE '" & m_TopWiidCard & strWk.Replace("'", "''") & "%') OR (CS.CHOKUSO_NM2 LIKE '" & m_TopWiidCard & strWk.Replace("'", "''") & "%'))"
+                            t_Where = t_Where & " AND ((CS.CHOKUSO_NM1 LIKE '" & m_TopWildCard & strWk.Replace("'", "''") & "%') OR (CS.CHOKUSO_NM2 LIKE '" & m_TopWildCard & strWk.Replace("'", "''") & "%'))"
                         End If
                     Next
             End Select
@@ -258,14 +258,14 @@ Partial Public Class FRM_FK02_001
                 Case enmAimai.Cd
                     For Each strWk As String In PI_Bassui
                         If strWk <> "" Then
-                            t_Where = t_Where & " AND (US.UNSOU_CD LIKE '" & m_TopWiidCard & strWk.Replace("'", "''") & "%') "
+                            t_Where = t_Where & " AND (US.UNSOU_CD LIKE '" & m_TopWildCard & strWk.Replace("'", "''") & "%') "
                         End If
                     Next
 
                 Case enmAimai.Km
                     For Each strWk As String In PI_Bassui
                         If strWk <> "" Then
-                            t_Where = t_Where & " AND (US.UNSOU_KM LIKE '" & m_TopWiidCard & strWk.Replace("'", "''") & "%') "
+                            t_Where = t_Where & " AND (US.UNSOU_KM LIKE '" & m_TopWildCard & strWk.Replace("'", "''") & "%') "
                         End If
                     Next
 
@@ -275,7 +275,7 @@ Partial Public Class FRM_FK02_001
                             ' Carriers have a single name column, so name search checks only
                             ' UNSOU_NM. The ORDER BY below is fixed to the code and ignores
                             ' m_Sort.
-                            t_Where = t_Where & " AND (US.UNSOU_NM LIKE '" & m_TopWiidCard & strWk.Replace("'", "''") & "%') "
+                            t_Where = t_Where & " AND (US.UNSOU_NM LIKE '" & m_TopWildCard & strWk.Replace("'", "''") & "%') "
                         End If
                     Next
             End Select
@@ -337,14 +337,14 @@ Partial Public Class FRM_FK02_001
                 Case enmAimai.Cd
                     For Each strWk As String In PI_Bassui
                         If strWk <> "" Then
-                            t_Where = t_Where & " AND (SF.SOUFU_CD LIKE '" & m_TopWiidCard & strWk.Replace("'", "''") & "%') "
+                            t_Where = t_Where & " AND (SF.SOUFU_CD LIKE '" & m_TopWildCard & strWk.Replace("'", "''") & "%') "
                         End If
                     Next
 
                 Case enmAimai.Km
                     For Each strWk As String In PI_Bassui
                         If strWk <> "" Then
-                            t_Where = t_Where & " AND (SF.SOUFU_KM LIKE '" & m_TopWiidCard & strWk.Replace("'", "''") & "%') "
+                            t_Where = t_Where & " AND (SF.SOUFU_KM LIKE '" & m_TopWildCard & strWk.Replace("'", "''") & "%') "
                         End If
                     Next
 
@@ -353,7 +353,7 @@ Partial Public Class FRM_FK02_001
                         If strWk <> "" Then
                             ' As with delivery destinations, either name column may match, and the
                             ' terms are ANDed.
-                            t_Where = t_Where & " AND ((SF.SOUFU_NM1 LIKE '" & m_TopWiidCard & strWk.Replace("'", "''") & "%') OR (SF.SOUFU_NM2 LIKE '" & m_TopWiidCard & strWk.Replace("'", "''") & "%'))"
+                            t_Where = t_Where & " AND ((SF.SOUFU_NM1 LIKE '" & m_TopWildCard & strWk.Replace("'", "''") & "%') OR (SF.SOUFU_NM2 LIKE '" & m_TopWildCard & strWk.Replace("'", "''") & "%'))"
                         End If
                     Next
             End Select
@@ -555,14 +555,14 @@ Partial Public Class FRM_FK02_001
                 Case enmAimai.Cd
                     For Each strWk As String In PI_Bassui
                         If strWk <> "" Then
-                            t_Where = t_Where & " AND (HN.HIN_CD LIKE '" & m_TopWiidCard & strWk.Replace("'", "''") & "%') "
+                            t_Where = t_Where & " AND (HN.HIN_CD LIKE '" & m_TopWildCard & strWk.Replace("'", "''") & "%') "
                         End If
                     Next
 
                 Case enmAimai.Km
                     For Each strWk As String In PI_Bassui
                         If strWk <> "" Then
-                            t_Where = t_Where & " AND (HN.HIN_KM LIKE '" & m_TopWiidCard & strWk.Replace("'", "''") & "%') "
+                            t_Where = t_Where & " AND (HN.HIN_KM LIKE '" & m_TopWildCard & strWk.Replace("'", "''") & "%') "
                         End If
                     Next
 
@@ -570,7 +570,7 @@ Partial Public Class FRM_FK02_001
                     For Each strWk As String In PI_Bassui
                         If strWk <> "" Then
                             ' Products have one name column, so only HIN_NM is searched.
-                            t_Where = t_Where & " AND (HN.HIN_NM LIKE '" & m_TopWiidCard & strWk.Replace("'", "''") & "%') "
+                            t_Where = t_Where & " AND (HN.HIN_NM LIKE '" & m_TopWildCard & strWk.Replace("'", "''") & "%') "
                         End If
                     Next
             End Select
@@ -703,7 +703,7 @@ Partial Public Class FRM_FK02_001
                 Case enmAimai.Cd
                     For Each strWk As String In PI_Bassui
                         If strWk <> "" Then
-                            t_Where = t_Where & " AND (TY.TEKI_CD LIKE '" & m_TopWiidCard & strWk.Replace("'", "''") & "%') "
+                            t_Where = t_Where & " AND (TY.TEKI_CD LIKE '" & m_TopWildCard & strWk.Replace("'", "''") & "%') "
                         End If
                     Next
 
@@ -712,7 +712,7 @@ Partial Public Class FRM_FK02_001
                 Case enmAimai.Nm
                     For Each strWk As String In PI_Bassui
                         If strWk <> "" Then
-                            t_Where = t_Where & " AND ((TY.TEKI_NM1 LIKE '" & m_TopWiidCard & strWk.Replace("'", "''") & "%') OR (TY.TEKI_NM2 LIKE '" & m_TopWiidCard & strWk.Replace("'", "''") & "%'))"
+                            t_Where = t_Where & " AND ((TY.TEKI_NM1 LIKE '" & m_TopWildCard & strWk.Replace("'", "''") & "%') OR (TY.TEKI_NM2 LIKE '" & m_TopWildCard & strWk.Replace("'", "''") & "%'))"
                         End If
                     Next
             End Select

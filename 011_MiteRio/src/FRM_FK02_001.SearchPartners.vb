@@ -189,23 +189,23 @@ Partial Public Class FRM_FK02_001
             Select Case m_Aimai
                 Case FRM_FK02_001.enmAimai.Cd      ' コード
                     ' Each non-empty term adds its own AND, so a record must match every term.
-                    ' Terms {"AB","C"} give TOKSK_CD LIKE m_TopWiidCard+'AB%' AND TOKSK_CD LIKE
-                    ' m_TopWiidCard+'C%'.
+                    ' Terms {"AB","C"} give TOKSK_CD LIKE m_TopWildCard+'AB%' AND TOKSK_CD LIKE
+                    ' m_TopWildCard+'C%'.
                     For Each strBassui In PI_Bassui
                         ' Empty terms are skipped. An array of only empty terms adds no condition
                         ' and reads every record, up to the Top limit. A Nothing array makes For
                         ' Each throw, and the error is shown from the catch.
                         If strBassui <> "" Then
-                            ' m_TopWiidCard goes in front of the term. An empty value gives a
+                            ' m_TopWildCard goes in front of the term. An empty value gives a
                             ' starts-with match and "%" gives a contains match. Single quotes are
                             ' doubled so the term stays inside the SQL literal.
-                            strTemp = strTemp & " AND (TK.TOKSK_CD LIKE '" & m_TopWiidCard & strBassui.Replace("'", "''") & "%') "
+                            strTemp = strTemp & " AND (TK.TOKSK_CD LIKE '" & m_TopWildCard & strBassui.Replace("'", "''") & "%') "
                         End If
                     Next
                 Case FRM_FK02_001.enmAimai.Km      ' カナ
                     For Each strBassui In PI_Bassui
                         If strBassui <> "" Then
-                            strTemp = strTemp & " AND (TK.TOKSK_KM LIKE '" & m_TopWiidCard & strBassui.Replace("'", "''") & "%') "
+                            strTemp = strTemp & " AND (TK.TOKSK_KM LIKE '" & m_TopWildCard & strBassui.Replace("'", "''") & "%') "
                         End If
                     Next
                 Case FRM_FK02_001.enmAimai.Nm      ' 名称
@@ -213,8 +213,8 @@ Partial Public Class FRM_FK02_001
                         If strBassui <> "" Then
                             ' In name mode a term matches when either NM1 or NM2 matches the
                             ' pattern.
-                            strTemp = strTemp & " AND ((TK.TOKSK_NM1 LIKE '" & m_TopWiidCard & strBassui.Replace("'", "''") & "%') " _
-                                              & "OR (TK.TOKSK_NM2 LIKE '" & m_TopWiidCard & strBassui.Replace("'", "''") & "%'))"
+                            strTemp = strTemp & " AND ((TK.TOKSK_NM1 LIKE '" & m_TopWildCard & strBassui.Replace("'", "''") & "%') " _
+                                              & "OR (TK.TOKSK_NM2 LIKE '" & m_TopWildCard & strBassui.Replace("'", "''") & "%'))"
                         End If
                     Next
             End Select
@@ -291,20 +291,20 @@ Partial Public Class FRM_FK02_001
                 Case FRM_FK02_001.enmAimai.Cd      ' コード
                     For Each strBassui In PI_Bassui
                         If strBassui <> "" Then
-                            strTemp = strTemp & " AND (TK.TOKSK_CD LIKE '" & m_TopWiidCard & strBassui.Replace("'", "''") & "%') "
+                            strTemp = strTemp & " AND (TK.TOKSK_CD LIKE '" & m_TopWildCard & strBassui.Replace("'", "''") & "%') "
                         End If
                     Next
                 Case FRM_FK02_001.enmAimai.Km      ' カナ
                     For Each strBassui In PI_Bassui
                         If strBassui <> "" Then
-                            strTemp = strTemp & " AND (TK.TOKSK_KM LIKE '" & m_TopWiidCard & strBassui.Replace("'", "''") & "%') "
+                            strTemp = strTemp & " AND (TK.TOKSK_KM LIKE '" & m_TopWildCard & strBassui.Replace("'", "''") & "%') "
                         End If
                     Next
                 Case FRM_FK02_001.enmAimai.Nm      ' 名称
                     For Each strBassui In PI_Bassui
                         If strBassui <> "" Then
-                            strTemp = strTemp & " AND ((TK.TOKSK_NM1 LIKE '" & m_TopWiidCard & strBassui.Replace("'", "''") & "%') " _
-                                              & "OR (TK.TOKSK_NM2 LIKE '" & m_TopWiidCard & strBassui.Replace("'", "''") & "%'))"
+                            strTemp = strTemp & " AND ((TK.TOKSK_NM1 LIKE '" & m_TopWildCard & strBassui.Replace("'", "''") & "%') " _
+                                              & "OR (TK.TOKSK_NM2 LIKE '" & m_TopWildCard & strBassui.Replace("'", "''") & "%'))"
                         End If
                     Next
             End Select
@@ -372,21 +372,21 @@ Partial Public Class FRM_FK02_001
                     For Each strBassui In PI_Bassui
                         If strBassui <> "" Then
                             ' The same rules as the customer search apply: one AND per non-empty
-                            ' term, with m_TopWiidCard in front of each term.
-                            strTemp = strTemp & " AND (SK.SIRSK_CD LIKE '" & m_TopWiidCard & strBassui.Replace("'", "''") & "%') "
+                            ' term, with m_TopWildCard in front of each term.
+                            strTemp = strTemp & " AND (SK.SIRSK_CD LIKE '" & m_TopWildCard & strBassui.Replace("'", "''") & "%') "
                         End If
                     Next
                 Case FRM_FK02_001.enmAimai.Km      ' カナ
                     For Each strBassui In PI_Bassui
                         If strBassui <> "" Then
-                            strTemp = strTemp & " AND (SK.SIRSK_KM LIKE '" & m_TopWiidCard & strBassui.Replace("'", "''") & "%') "
+                            strTemp = strTemp & " AND (SK.SIRSK_KM LIKE '" & m_TopWildCard & strBassui.Replace("'", "''") & "%') "
                         End If
                     Next
                 Case FRM_FK02_001.enmAimai.Nm      ' 名称
                     For Each strBassui In PI_Bassui
                         If strBassui <> "" Then
-                            strTemp = strTemp & " AND ((SK.SIRSK_NM1 LIKE '" & m_TopWiidCard & strBassui.Replace("'", "''") & "%') " _
-                                              & "OR (SK.SIRSK_NM2 LIKE '" & m_TopWiidCard & strBassui.Replace("'", "''") & "%'))"
+                            strTemp = strTemp & " AND ((SK.SIRSK_NM1 LIKE '" & m_TopWildCard & strBassui.Replace("'", "''") & "%') " _
+                                              & "OR (SK.SIRSK_NM2 LIKE '" & m_TopWildCard & strBassui.Replace("'", "''") & "%'))"
                         End If
                     Next
             End Select
@@ -452,20 +452,20 @@ Partial Public Class FRM_FK02_001
                 Case FRM_FK02_001.enmAimai.Cd      ' コード
                     For Each strBassui In PI_Bassui
                         If strBassui <> "" Then
-                            strTemp = strTemp & " AND (SK.SIRSK_CD LIKE '" & m_TopWiidCard & strBassui.Replace("'", "''") & "%') "
+                            strTemp = strTemp & " AND (SK.SIRSK_CD LIKE '" & m_TopWildCard & strBassui.Replace("'", "''") & "%') "
                         End If
                     Next
                 Case FRM_FK02_001.enmAimai.Km      ' カナ
                     For Each strBassui In PI_Bassui
                         If strBassui <> "" Then
-                            strTemp = strTemp & " AND (SK.SIRSK_KM LIKE '" & m_TopWiidCard & strBassui.Replace("'", "''") & "%') "
+                            strTemp = strTemp & " AND (SK.SIRSK_KM LIKE '" & m_TopWildCard & strBassui.Replace("'", "''") & "%') "
                         End If
                     Next
                 Case FRM_FK02_001.enmAimai.Nm      ' 名称
                     For Each strBassui In PI_Bassui
                         If strBassui <> "" Then
-                            strTemp = strTemp & " AND ((SK.SIRSK_NM1 LIKE '" & m_TopWiidCard & strBassui.Replace("'", "''") & "%') " _
-                                              & "OR (SK.SIRSK_NM2 LIKE '" & m_TopWiidCard & strBassui.Replace("'", "''") & "%'))"
+                            strTemp = strTemp & " AND ((SK.SIRSK_NM1 LIKE '" & m_TopWildCard & strBassui.Replace("'", "''") & "%') " _
+                                              & "OR (SK.SIRSK_NM2 LIKE '" & m_TopWildCard & strBassui.Replace("'", "''") & "%'))"
                         End If
                     Next
             End Select

@@ -129,7 +129,7 @@ Partial Public Class FRM_FK02_001
 
 #Region "■クラス変数宣言"
 
-    Private m_TopWiidCard As String
+    Private m_TopWildCard As String
 
     ''' <summary>曖昧検索の状態を保持する変数</summary>
     Private m_Aimai As enmAimai

@@ -159,11 +159,11 @@ Partial Public Class FRM_FK02_001
                     'パラメータが入力されていた場合に検索条件に追加
                     If strBassui <> "" Then
                         ' Each space-separated word adds its own AND condition, so a row must
-                        ' match every word. With "contains" selected, m_TopWiidCard is "%", so "ab
+                        ' match every word. With "contains" selected, m_TopWildCard is "%", so "ab
                         ' cd" becomes KOZA_CD LIKE '%ab%' AND KOZA_CD LIKE '%cd%'. With "starts
                         ' with" it is "", which gives LIKE 'ab%'. Single quotes are doubled so
                         ' they stay inside the literal.
-                        strWhereAddition = strWhereAddition & " AND (KO.KOZA_CD LIKE '" & m_TopWiidCard & Replace(strBassui, "'", "''") & "%') "
+                        strWhereAddition = strWhereAddition & " AND (KO.KOZA_CD LIKE '" & m_TopWildCard & Replace(strBassui, "'", "''") & "%') "
                     End If
                 Next
 
@@ -173,7 +173,7 @@ Partial Public Class FRM_FK02_001
                     If strBassui <> "" Then
                         ' Kana input goes through Com06_ForSql rather than the plain quote
                         ' doubling used for code and name.
-                        strWhereAddition = strWhereAddition & " AND (KO.KANAMEIGI LIKE '" & m_TopWiidCard & Com06.Com06_ForSql(strBassui, False) & "%') "
+                        strWhereAddition = strWhereAddition & " AND (KO.KANAMEIGI LIKE '" & m_TopWildCard & Com06.Com06_ForSql(strBassui, False) & "%') "
                     End If
                 Next
 
@@ -181,7 +181,7 @@ Partial Public Class FRM_FK02_001
                 For Each strBassui In PI_Bassui
                     'パラメータが入力されていた場合に検索条件に追加
                     If strBassui <> "" Then
-                        strWhereAddition = strWhereAddition & " AND (KO.KOZA_NM LIKE '" & m_TopWiidCard & Replace(strBassui, "'", "''") & "%')"
+                        strWhereAddition = strWhereAddition & " AND (KO.KOZA_NM LIKE '" & m_TopWildCard & Replace(strBassui, "'", "''") & "%')"
                     End If
                 Next
 
@@ -359,10 +359,10 @@ Partial Public Class FRM_FK02_001
             '2013/09/11
             If radBasyoFukumu.Checked Then
                 '取引先・品マスタの検索条件について  　場所「含む」の時「%」追加
-                m_TopWiidCard = "%"
+                m_TopWildCard = "%"
             Else
                 '　「始まる」の時は削除
-                m_TopWiidCard = ""
+                m_TopWildCard = ""
             End If
             ' The mode and base SQL are restored from the values kept at initialisation before
             ' each search. The search methods read only the shared FK02 fields.

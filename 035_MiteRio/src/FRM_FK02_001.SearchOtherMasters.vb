@@ -66,10 +66,10 @@ Partial Public Class FRM_FK02_001
                     For Each strData In PI_Bassui
                         If strData <> "" Then
                             ' Each non-empty search term adds its own AND condition, so a row must
-                            ' match every term. m_TopWiidCard is put in front of each term and "%"
-                            ' after it. If m_TopWiidCard holds "%", the term "AB" becomes LIKE
+                            ' match every term. m_TopWildCard is put in front of each term and "%"
+                            ' after it. If m_TopWildCard holds "%", the term "AB" becomes LIKE
                             ' '%AB%'. If it is empty, the term becomes LIKE 'AB%', a prefix match.
-                            strSQL = strSQL & " AND (NN.NOUNYU_CD LIKE '" & m_TopWiidCard & SqlEscape(strData) & "%') "
+                            strSQL = strSQL & " AND (NN.NOUNYU_CD LIKE '" & m_TopWildCard & SqlEscape(strData) & "%') "
                         End If
                     Next
                 Case enmAimai.Km                                'カナ検索
@@ -77,14 +77,14 @@ Partial Public Class FRM_FK02_001
                         If strData <> "" Then
                             ' The N prefix makes the literal Unicode, so kana text is compared as
                             ' nvarchar.
-                            strSQL = strSQL & " AND (NN.NOUNYU_KM LIKE N'" & m_TopWiidCard & SqlEscape(strData) & "%') "
+                            strSQL = strSQL & " AND (NN.NOUNYU_KM LIKE N'" & m_TopWildCard & SqlEscape(strData) & "%') "
                         End If
                     Next
                 Case enmAimai.Nm                                '名称検索
                     For Each strData In PI_Bassui
                         If strData <> "" Then
                             ' A name term matches if it is found in either NM1 or NM2.
-                            strSQL = strSQL & " AND ((NN.NOUNYU_NM1 LIKE N'" & m_TopWiidCard & SqlEscape(strData) & "%') OR (NN.NOUNYU_NM2 LIKE N'" & m_TopWiidCard & SqlEscape(strData) & "%'))"
+                            strSQL = strSQL & " AND ((NN.NOUNYU_NM1 LIKE N'" & m_TopWildCard & SqlEscape(strData) & "%') OR (NN.NOUNYU_NM2 LIKE N'" & m_TopWildCard & SqlEscape(strData) & "%'))"
                         End If
                     Next
             End Select
@@ -167,19 +167,19 @@ Partial Public Class FRM_FK02_001
                 Case enmAimai.Cd                                    'コード検索
                     For Each strData In PI_Bassui
                         If strData <> "" Then
-                            strSQL = strSQL & " AND (CS.CHOKUSO_CD LIKE '" & m_TopWiidCard & SqlEscape(strData) & "%') "
+                            strSQL = strSQL & " AND (CS.CHOKUSO_CD LIKE '" & m_TopWildCard & SqlEscape(strData) & "%') "
                         End If
                     Next
                 Case enmAimai.Km                                'カナ検索
                     For Each strData In PI_Bassui
                         If strData <> "" Then
-                            strSQL = strSQL & " AND (CS.CHOKUSO_KM LIKE N'" & m_TopWiidCard & SqlEscape(strData) & "%') "
+                            strSQL = strSQL & " AND (CS.CHOKUSO_KM LIKE N'" & m_TopWildCard & SqlEscape(strData) & "%') "
                         End If
                     Next
                 Case enmAimai.Nm                                '名称検索
                     For Each strData In PI_Bassui
                         If strData <> "" Then
-                            strSQL = strSQL & " AND ((CS.CHOKUSO_NM1 LIKE N'" & m_TopWiidCard & SqlEscape(strData) & "%') OR (CS.CHOKUSO_NM2 LIKE N'" & m_TopWiidCard & SqlEscape(strData) & "%'))"
+                            strSQL = strSQL & " AND ((CS.CHOKUSO_NM1 LIKE N'" & m_TopWildCard & SqlEscape(strData) & "%') OR (CS.CHOKUSO_NM2 LIKE N'" & m_TopWildCard & SqlEscape(strData) & "%'))"
                         End If
                     Next
             End Select
@@ -241,19 +241,19 @@ Partial Public Class FRM_FK02_001
                 Case enmAimai.Cd                                    'コード検索
                     For Each strData In PI_Bassui
                         If strData <> "" Then
-                            strSQL = strSQL & " AND (US.UNSOU_CD LIKE '" & m_TopWiidCard & SqlEscape(strData) & "%') "
+                            strSQL = strSQL & " AND (US.UNSOU_CD LIKE '" & m_TopWildCard & SqlEscape(strData) & "%') "
                         End If
                     Next
                 Case enmAimai.Km                                'カナ検索
                     For Each strData In PI_Bassui
                         If strData <> "" Then
-                            strSQL = strSQL & " AND (US.UNSOU_KM LIKE '" & m_TopWiidCard & SqlEscape(strData) & "%') "
+                            strSQL = strSQL & " AND (US.UNSOU_KM LIKE '" & m_TopWildCard & SqlEscape(strData) & "%') "
                         End If
                     Next
                 Case enmAimai.Nm                                '名称検索
                     For Each strData In PI_Bassui
                         If strData <> "" Then
-                            strSQL = strSQL & " AND (US.UNSOU_NM LIKE '" & m_TopWiidCard & SqlEscape(strData) & "%') "
+                            strSQL = strSQL & " AND (US.UNSOU_NM LIKE '" & m_TopWildCard & SqlEscape(strData) & "%') "
                         End If
                     Next
             End Select
@@ -310,19 +310,19 @@ Partial Public Class FRM_FK02_001
                 Case enmAimai.Cd                                    'コード検索
                     For Each strData In PI_Bassui
                         If strData <> "" Then
-                            strSQL = strSQL & " AND (SF.SOUFU_CD LIKE '" & m_TopWiidCard & SqlEscape(strData) & "%') "
+                            strSQL = strSQL & " AND (SF.SOUFU_CD LIKE '" & m_TopWildCard & SqlEscape(strData) & "%') "
                         End If
                     Next
                 Case enmAimai.Km                                'カナ検索
                     For Each strData In PI_Bassui
                         If strData <> "" Then
-                            strSQL = strSQL & " AND (SF.SOUFU_KM LIKE '" & m_TopWiidCard & SqlEscape(strData) & "%') "
+                            strSQL = strSQL & " AND (SF.SOUFU_KM LIKE '" & m_TopWildCard & SqlEscape(strData) & "%') "
                         End If
                     Next
                 Case enmAimai.Nm                                '名称検索
                     For Each strData In PI_Bassui
                         If strData <> "" Then
-                            strSQL = strSQL & " AND ((SF.SOUFU_NM1 LIKE '" & m_TopWiidCard & SqlEscape(strData) & "%') OR (SF.SOUFU_NM2 LIKE '" & m_TopWiidCard & SqlEscape(strData) & "%'))"
+                            strSQL = strSQL & " AND ((SF.SOUFU_NM1 LIKE '" & m_TopWildCard & SqlEscape(strData) & "%') OR (SF.SOUFU_NM2 LIKE '" & m_TopWildCard & SqlEscape(strData) & "%'))"
                         End If
                     Next
             End Select
@@ -534,19 +534,19 @@ Partial Public Class FRM_FK02_001
                 Case enmAimai.Cd                                    'コード検索
                     For Each strData In PI_Bassui
                         If strData <> "" Then
-                            strSQL = strSQL & " AND (HN.HIN_CD LIKE '" & m_TopWiidCard & SqlEscape(strData) & "%') "
+                            strSQL = strSQL & " AND (HN.HIN_CD LIKE '" & m_TopWildCard & SqlEscape(strData) & "%') "
                         End If
                     Next
                 Case enmAimai.Km                                'カナ検索
                     For Each strData In PI_Bassui
                         If strData <> "" Then
-                            strSQL = strSQL & " AND (HN.HIN_KM LIKE N'" & m_TopWiidCard & SqlEscape(strData) & "%') "
+                            strSQL = strSQL & " AND (HN.HIN_KM LIKE N'" & m_TopWildCard & SqlEscape(strData) & "%') "
                         End If
                     Next
                 Case enmAimai.Nm                                '名称検索
                     For Each strData In PI_Bassui
                         If strData <> "" Then
-                            strSQL = strSQL & " AND (HN.HIN_NM LIKE N'" & m_TopWiidCard & SqlEscape(strData) & "%') "
+                            strSQL = strSQL & " AND (HN.HIN_NM LIKE N'" & m_TopWildCard & SqlEscape(strData) & "%') "
                         End If
                     Next
             End Select
@@ -669,7 +669,7 @@ Partial Public Class FRM_FK02_001
                 Case enmAimai.Cd                                    'コード検索
                     For Each strData In PI_Bassui
                         If strData <> "" Then
-                            strSQL = strSQL & " AND (TY.TEKI_CD LIKE '" & m_TopWiidCard & SqlEscape(strData) & "%') "
+                            strSQL = strSQL & " AND (TY.TEKI_CD LIKE '" & m_TopWildCard & SqlEscape(strData) & "%') "
                         End If
                     Next
                 ' Accounts have no kana case, so with enmAimai.Km the search terms add no
@@ -677,7 +677,7 @@ Partial Public Class FRM_FK02_001
                 Case enmAimai.Nm                                '名称検索
                     For Each strData In PI_Bassui
                         If strData <> "" Then
-                            strSQL = strSQL & " AND ((TY.TEKI_NM1 LIKE N'" & m_TopWiidCard & SqlEscape(strData) & "%') OR (TY.TEKI_NM2 LIKE N'" & m_TopWiidCard & SqlEscape(strData) & "%'))"
+                            strSQL = strSQL & " AND ((TY.TEKI_NM1 LIKE N'" & m_TopWildCard & SqlEscape(strData) & "%') OR (TY.TEKI_NM2 LIKE N'" & m_TopWildCard & SqlEscape(strData) & "%'))"
                         End If
                     Next
             End Select

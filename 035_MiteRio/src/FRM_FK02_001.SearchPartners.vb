@@ -190,19 +190,19 @@ Partial Public Class FRM_FK02_001
                 Case enmAimai.Cd            'コード検索
                     For Each Wst_Bassui In PI_Bassui
                         If Wst_Bassui <> "" Then
-                            WstSql2 = WstSql2 & " AND (TK.TOKSK_CD LIKE '" & m_TopWiidCard & Replace(Wst_Bassui, "'", "''") & "%') "
+                            WstSql2 = WstSql2 & " AND (TK.TOKSK_CD LIKE '" & m_TopWildCard & Replace(Wst_Bassui, "'", "''") & "%') "
                         End If
                     Next
                 Case enmAimai.Km            'カナ名で検索
                     For Each Wst_Bassui In PI_Bassui
                         If Wst_Bassui <> "" Then
-                            WstSql2 = WstSql2 & " AND (TK.TOKSK_KM LIKE N'" & m_TopWiidCard & Replace(Wst_Bassui, "'", "''") & "%') "
+                            WstSql2 = WstSql2 & " AND (TK.TOKSK_KM LIKE N'" & m_TopWildCard & Replace(Wst_Bassui, "'", "''") & "%') "
                         End If
                     Next
                 Case enmAimai.Nm            '漢字名で検索
                     For Each Wst_Bassui In PI_Bassui
                         If Wst_Bassui <> "" Then
-                            WstSql2 = WstSql2 & " AND ((TK.TOKSK_NM1 LIKE N'" & m_TopWiidCard & Replace(Wst_Bassui, "'", "''") & "%') OR (TK.TOKSK_NM2 LIKE N'" & m_TopWiidCard & Replace(Wst_Bassui, "'", "''") & "%'))"
+                            WstSql2 = WstSql2 & " AND ((TK.TOKSK_NM1 LIKE N'" & m_TopWildCard & Replace(Wst_Bassui, "'", "''") & "%') OR (TK.TOKSK_NM2 LIKE N'" & m_TopWildCard & Replace(Wst_Bassui, "'", "''") & "%'))"
                         End If
                     Next
             End Select
@@ -279,19 +279,19 @@ Partial Public Class FRM_FK02_001
                 Case enmAimai.Cd            'コード検索
                     For Each Wst_Bassui In PI_Bassui
                         If Wst_Bassui <> "" Then
-                            WstSql2 = WstSql2 & " AND (TK.TOKSK_CD LIKE '" & m_TopWiidCard & Replace(Wst_Bassui, "'", "''") & "%') "
+                            WstSql2 = WstSql2 & " AND (TK.TOKSK_CD LIKE '" & m_TopWildCard & Replace(Wst_Bassui, "'", "''") & "%') "
                         End If
                     Next
                 Case enmAimai.Km            'カナ名で検索
                     For Each Wst_Bassui In PI_Bassui
                         If Wst_Bassui <> "" Then
-                            WstSql2 = WstSql2 & " AND (TK.TOKSK_KM LIKE N'" & m_TopWiidCard & Replace(Wst_Bassui, "'", "''") & "%') "
+                            WstSql2 = WstSql2 & " AND (TK.TOKSK_KM LIKE N'" & m_TopWildCard & Replace(Wst_Bassui, "'", "''") & "%') "
                         End If
                     Next
                 Case enmAimai.Nm            '漢字名で検索
                     For Each Wst_Bassui In PI_Bassui
                         If Wst_Bassui <> "" Then
-                            WstSql2 = WstSql2 & " AND ((TK.TOKSK_NM1 LIKE N'" & m_TopWiidCard & Replace(Wst_Bassui, "'", "''") & "%') OR (TK.TOKSK_NM2 LIKE N'" & m_TopWiidCard & Replace(Wst_Bassui, "'", "''") & "%'))"
+                            WstSql2 = WstSql2 & " AND ((TK.TOKSK_NM1 LIKE N'" & m_TopWildCard & Replace(Wst_Bassui, "'", "''") & "%') OR (TK.TOKSK_NM2 LIKE N'" & m_TopWildCard & Replace(Wst_Bassui, "'", "''") & "%'))"
                         End If
                     Next
             End Select
@@ -368,19 +368,19 @@ Partial Public Class FRM_FK02_001
                 Case enmAimai.Cd            'コード検索
                     For Each Wst_Bassui In PI_Bassui
                         If Wst_Bassui <> "" Then
-                            WstSql2 = WstSql2 & " AND (SK.SIRSK_CD LIKE '" & m_TopWiidCard & Replace(Wst_Bassui, "'", "''") & "%') "
+                            WstSql2 = WstSql2 & " AND (SK.SIRSK_CD LIKE '" & m_TopWildCard & Replace(Wst_Bassui, "'", "''") & "%') "
                         End If
                     Next
                 Case enmAimai.Km            'カナ名で検索
                     For Each Wst_Bassui In PI_Bassui
                         If Wst_Bassui <> "" Then
-                            WstSql2 = WstSql2 & " AND (SK.SIRSK_KM LIKE N'" & m_TopWiidCard & Replace(Wst_Bassui, "'", "''") & "%') "
+                            WstSql2 = WstSql2 & " AND (SK.SIRSK_KM LIKE N'" & m_TopWildCard & Replace(Wst_Bassui, "'", "''") & "%') "
                         End If
                     Next
                 Case enmAimai.Nm            '漢字名で検索
                     For Each Wst_Bassui In PI_Bassui
                         If Wst_Bassui <> "" Then
-                            WstSql2 = WstSql2 & " AND ((SK.SIRSK_NM1 LIKE N'" & m_TopWiidCard & Replace(Wst_Bassui, "'", "''") & "%') OR (SK.SIRSK_NM2 LIKE N'" & m_TopWiidCard & Replace(Wst_Bassui, "'", "''") & "%'))"
+                            WstSql2 = WstSql2 & " AND ((SK.SIRSK_NM1 LIKE N'" & m_TopWildCard & Replace(Wst_Bassui, "'", "''") & "%') OR (SK.SIRSK_NM2 LIKE N'" & m_TopWildCard & Replace(Wst_Bassui, "'", "''") & "%'))"
                         End If
                     Next
             End Select
@@ -458,19 +458,19 @@ Partial Public Class FRM_FK02_001
                 Case enmAimai.Cd            'コード検索
                     For Each Wst_Bassui In PI_Bassui
                         If Wst_Bassui <> "" Then
-                            WstSql2 = WstSql2 & " AND (SK.SIRSK_CD LIKE '" & m_TopWiidCard & Replace(Wst_Bassui, "'", "''") & "%') "
+                            WstSql2 = WstSql2 & " AND (SK.SIRSK_CD LIKE '" & m_TopWildCard & Replace(Wst_Bassui, "'", "''") & "%') "
                         End If
                     Next
                 Case enmAimai.Km            'カナ名で検索
                     For Each Wst_Bassui In PI_Bassui
                         If Wst_Bassui <> "" Then
-                            WstSql2 = WstSql2 & " AND (SK.SIRSK_KM LIKE N'" & m_TopWiidCard & Replace(Wst_Bassui, "'", "''") & "%') "
+                            WstSql2 = WstSql2 & " AND (SK.SIRSK_KM LIKE N'" & m_TopWildCard & Replace(Wst_Bassui, "'", "''") & "%') "
                         End If
                     Next
                 Case enmAimai.Nm            '漢字名で検索
                     For Each Wst_Bassui In PI_Bassui
                         If Wst_Bassui <> "" Then
-                            WstSql2 = WstSql2 & " AND ((SK.SIRSK_NM1 LIKE N'" & m_TopWiidCard & Replace(Wst_Bassui, "'", "''") & "%') OR (SK.SIRSK_NM2 LIKE N'" & m_TopWiidCard & Replace(Wst_Bassui, "'", "''") & "%'))"
+                            WstSql2 = WstSql2 & " AND ((SK.SIRSK_NM1 LIKE N'" & m_TopWildCard & Replace(Wst_Bassui, "'", "''") & "%') OR (SK.SIRSK_NM2 LIKE N'" & m_TopWildCard & Replace(Wst_Bassui, "'", "''") & "%'))"
                         End If
                     Next
             End Select

@@ -43,7 +43,7 @@ Partial Public Class FRM_FK02_001
 
 #Region " メンバー変数宣言 "
 
-    Private m_TopWiidCard As String
+    Private m_TopWildCard As String
 
     Private m_Aimai As enmAimai             ' 「あいまい検索　製品名称」（スタート位置による切替えのenum)
     Private m_Sort As enmSort               ' 並び順 bassui  （str_Sort・・・Data if 違い） 

@@ -65,7 +65,7 @@ Partial Public Class FRM_FK02_001
                 Case enmAimai.Cd
                     For Each strBassui In PI_Bassui
                         If strBassui <> "" Then
-                            strWhere &= (" AND (NN.NOUNYU_CD LIKE '" & m_TopWiidCard & Com06.Com06_ForSql(strBassui, False) & "%') ")
+                            strWhere &= (" AND (NN.NOUNYU_CD LIKE '" & m_TopWildCard & Com06.Com06_ForSql(strBassui, False) & "%') ")
                         End If
                     Next
                 'カナ検索
@@ -76,7 +76,7 @@ Partial Public Class FRM_FK02_001
                             ' case-insensitive, and _KS keeps hiragana and katakana distinct. The
                             ' product, description and account searches use Japanese_CI_AS, which
                             ' does not keep them distinct.
-                            strWhere &= (" AND (LOWER(NN.NOUNYU_KM) LIKE LOWER('" & m_TopWiidCard & Com06.Com06_ForSql(strBassui, False) & "%') COLLATE Japanese_CI_AS_KS ) ")
+                            strWhere &= (" AND (LOWER(NN.NOUNYU_KM) LIKE LOWER('" & m_TopWildCard & Com06.Com06_ForSql(strBassui, False) & "%') COLLATE Japanese_CI_AS_KS ) ")
                         End If
                     Next
                 '名称検索
@@ -85,7 +85,7 @@ Partial Public Class FRM_FK02_001
                         If strBassui <> "" Then
                             ' Each word may match either name column. The input "AB CD" matches a
                             ' row with AB in NOUNYU_NM1 and CD in NOUNYU_NM2.
-                            strWhere &= (" AND ((LOWER(NN.NOUNYU_NM1) LIKE LOWER('" & m_TopWiidCard & Com06.Com06_ForSql(strBassui, False) & "%') COLLATE Japanese_CI_AS_KS ) OR (LOWER(NN.NOUNYU_NM2) LIKE LOWER('" & m_TopWiidCard & Com06.Com06_ForSql(strBassui, False) & "%') COLLATE Japanese_CI_AS_KS ))")
+                            strWhere &= (" AND ((LOWER(NN.NOUNYU_NM1) LIKE LOWER('" & m_TopWildCard & Com06.Com06_ForSql(strBassui, False) & "%') COLLATE Japanese_CI_AS_KS ) OR (LOWER(NN.NOUNYU_NM2) LIKE LOWER('" & m_TopWildCard & Com06.Com06_ForSql(strBassui, False) & "%') COLLATE Japanese_CI_AS_KS ))")
                         End If
                     Next
             End Select
@@ -262,21 +262,21 @@ Partial Public Class FRM_FK02_001
                 Case enmAimai.Cd
                     For Each strBassui In PI_Bassui
                         If strBassui <> "" Then
-                            strWhere &= (" AND (HN.HIN_CD LIKE '" & m_TopWiidCard & strBassui.Replace("'", "''") & "%') ")
+                            strWhere &= (" AND (HN.HIN_CD LIKE '" & m_TopWildCard & strBassui.Replace("'", "''") & "%') ")
                         End If
                     Next
                 'カナ検索
                 Case enmAimai.Km
                     For Each strBassui In PI_Bassui
                         If strBassui <> "" Then
-                            strWhere &= (" AND (HN.HIN_KM LIKE '" & m_TopWiidCard & strBassui.Replace("'", "''") & "%' COLLATE Japanese_CI_AS) ")
+                            strWhere &= (" AND (HN.HIN_KM LIKE '" & m_TopWildCard & strBassui.Replace("'", "''") & "%' COLLATE Japanese_CI_AS) ")
                         End If
                     Next
                 '名称検索
                 Case enmAimai.Nm
                     For Each strBassui In PI_Bassui
                         If strBassui <> "" Then
-                            strWhere &= (" AND (HN.HIN_NM LIKE '" & m_TopWiidCard & strBassui.Replace("'", "''") & "%' COLLATE Japanese_CI_AS) ")
+                            strWhere &= (" AND (HN.HIN_NM LIKE '" & m_TopWildCard & strBassui.Replace("'", "''") & "%' COLLATE Japanese_CI_AS) ")
                         End If
                     Next
             End Select
@@ -385,14 +385,14 @@ Partial Public Class FRM_FK02_001
                 Case enmAimai.Cd
                     For Each strBassui In PI_Bassui
                         If strBassui <> "" Then
-                            strWhere &= (" AND (TY.TEKI_CD LIKE '" & m_TopWiidCard & strBassui.Replace("'", "''") & "%') ")
+                            strWhere &= (" AND (TY.TEKI_CD LIKE '" & m_TopWildCard & strBassui.Replace("'", "''") & "%') ")
                         End If
                     Next
                 '名称検索
                 Case enmAimai.Nm
                     For Each strBassui In PI_Bassui
                         If strBassui <> "" Then
-                            strWhere &= (" AND (TY.TEKI_NM LIKE '" & m_TopWiidCard & strBassui.Replace("'", "''") & "%' COLLATE Japanese_CI_AS)")
+                            strWhere &= (" AND (TY.TEKI_NM LIKE '" & m_TopWildCard & strBassui.Replace("'", "''") & "%' COLLATE Japanese_CI_AS)")
                         End If
                     Next
             End Select
@@ -464,21 +464,21 @@ Partial Public Class FRM_FK02_001
                 Case enmAimai.Cd
                     For Each strBassui In PI_Bassui
                         If strBassui <> "" Then
-                            strWhere &= " AND (KO.KOZA_CD LIKE '" & m_TopWiidCard & strBassui.Replace("'", "''") & "%') "
+                            strWhere &= " AND (KO.KOZA_CD LIKE '" & m_TopWildCard & strBassui.Replace("'", "''") & "%') "
                         End If
                     Next
                 'カナ検索
                 Case enmAimai.Km
                     For Each strBassui In PI_Bassui
                         If strBassui <> "" Then
-                            strWhere &= " AND (KO.KANAMEIGI LIKE '" & m_TopWiidCard & Com06.Com06_ForSql(strBassui, False) & "%') "
+                            strWhere &= " AND (KO.KANAMEIGI LIKE '" & m_TopWildCard & Com06.Com06_ForSql(strBassui, False) & "%') "
                         End If
                     Next
                 '名称検索
                 Case enmAimai.Nm
                     For Each strBassui In PI_Bassui
                         If strBassui <> "" Then
-                            strWhere &= " AND (KO.KOZA_NM LIKE '" & m_TopWiidCard & strBassui.Replace("'", "''") & "%' COLLATE Japanese_CI_AS)"
+                            strWhere &= " AND (KO.KOZA_NM LIKE '" & m_TopWildCard & strBassui.Replace("'", "''") & "%' COLLATE Japanese_CI_AS)"
                         End If
                     Next
             End Select
@@ -616,9 +616,9 @@ Partial Public Class FRM_FK02_001
             strBassuis = Split(txtAimai.Text, " ")
             '検索位置設定
             If cboBasyo.SelectedIndex = 0 Then
-                m_TopWiidCard = "%"
+                m_TopWildCard = "%"
             Else
-                m_TopWiidCard = ""
+                m_TopWildCard = ""
             End If
 
             ' The shared mode and base query are restored from the copies taken before the dialog

@@ -115,7 +115,7 @@ Partial Public Class FRM_FK02_001
                     ' and Nm modes, because For Each over Nothing throws.
                     For Each strBuf As String In aryKana
                         If strBuf <> "" Then
-                            strWhere = strWhere & " AND (TK.TOKSK_CD LIKE '" & m_TopWiidCard & EscapeLiteral(strBuf) & "%') "
+                            strWhere = strWhere & " AND (TK.TOKSK_CD LIKE '" & m_TopWildCard & EscapeLiteral(strBuf) & "%') "
                         End If
                     Next
                 Case enmAimai.Km
@@ -125,7 +125,7 @@ Partial Public Class FRM_FK02_001
                             ' Japanese_CI_AS ignores case, kana type and character width, so the
                             ' stored reading matches whether it is held as half-width or
                             ' full-width, hiragana or katakana.
-                            strWhere = strWhere & " AND (TK.TOKSK_KM LIKE '" & m_TopWiidCard & EscapeLiteral(strBuf) & "%' COLLATE Japanese_CI_AS ) "
+                            strWhere = strWhere & " AND (TK.TOKSK_KM LIKE '" & m_TopWildCard & EscapeLiteral(strBuf) & "%' COLLATE Japanese_CI_AS ) "
                         End If
                     Next
                 Case enmAimai.Nm
@@ -134,7 +134,7 @@ Partial Public Class FRM_FK02_001
                         If strBuf <> "" Then
                             ' A term matches when either name field starts with it, and each term
                             ' still has to match on its own.
-                            strWhere = strWhere & " AND ((TK.TOKSK_NM1 LIKE '" & m_TopWiidCard & EscapeLiteral(strBuf) & "%' COLLATE Japanese_CI_AS) OR (TK.TOKSK_NM2 LIKE '" & m_TopWiidCard & EscapeLiteral(strBuf) & "%' COLLATE Japanese_CI_AS))"
+                            strWhere = strWhere & " AND ((TK.TOKSK_NM1 LIKE '" & m_TopWildCard & EscapeLiteral(strBuf) & "%' COLLATE Japanese_CI_AS) OR (TK.TOKSK_NM2 LIKE '" & m_TopWildCard & EscapeLiteral(strBuf) & "%' COLLATE Japanese_CI_AS))"
                         End If
                     Next
 
@@ -225,21 +225,21 @@ Partial Public Class FRM_FK02_001
                     Dim aryKana As String() = PI_Bassui
                     For Each strBuf As String In aryKana
                         If strBuf <> "" Then
-                            strWhere = strWhere & " AND (TK.TOKSK_CD LIKE '" & m_TopWiidCard & EscapeLiteral(strBuf) & "%') "
+                            strWhere = strWhere & " AND (TK.TOKSK_CD LIKE '" & m_TopWildCard & EscapeLiteral(strBuf) & "%') "
                         End If
                     Next
                 Case enmAimai.Km
                     Dim aryKana As String() = PI_Bassui
                     For Each strBuf As String In aryKana
                         If strBuf <> "" Then
-                            strWhere = strWhere & " AND (TK.TOKSK_KM LIKE '" & m_TopWiidCard & EscapeLiteral(strBuf) & "%' COLLATE Japanese_CI_AS) "
+                            strWhere = strWhere & " AND (TK.TOKSK_KM LIKE '" & m_TopWildCard & EscapeLiteral(strBuf) & "%' COLLATE Japanese_CI_AS) "
                         End If
                     Next
                 Case enmAimai.Nm
                     Dim aryKana As String() = PI_Bassui
                     For Each strBuf As String In aryKana
                         If strBuf <> "" Then
-                            strWhere = strWhere & " AND ((TK.TOKSK_NM1 LIKE '" & m_TopWiidCard & EscapeLiteral(strBuf) & "%' COLLATE Japanese_CI_AS) OR (TK.TOKSK_NM2 LIKE '" & m_TopWiidCard & EscapeLiteral(strBuf) & "%' COLLATE Japanese_CI_AS))"
+                            strWhere = strWhere & " AND ((TK.TOKSK_NM1 LIKE '" & m_TopWildCard & EscapeLiteral(strBuf) & "%' COLLATE Japanese_CI_AS) OR (TK.TOKSK_NM2 LIKE '" & m_TopWildCard & EscapeLiteral(strBuf) & "%' COLLATE Japanese_CI_AS))"
                         End If
                     Next
 
@@ -333,21 +333,21 @@ Partial Public Class FRM_FK02_001
                     Dim aryKana As String() = PI_Bassui
                     For Each strBuf As String In aryKana
                         If strBuf <> "" Then
-                            strWhere = strWhere & " AND (GE.GENBA_CD LIKE '" & m_TopWiidCard & EscapeLiteral(strBuf) & "%') "
+                            strWhere = strWhere & " AND (GE.GENBA_CD LIKE '" & m_TopWildCard & EscapeLiteral(strBuf) & "%') "
                         End If
                     Next
                 Case enmAimai.Km
                     Dim aryKana As String() = PI_Bassui
                     For Each strBuf As String In aryKana
                         If strBuf <> "" Then
-                            strWhere = strWhere & " AND (GE.GENBA_KM LIKE '" & m_TopWiidCard & EscapeLiteral(strBuf) & "%' COLLATE Japanese_CI_AS) "
+                            strWhere = strWhere & " AND (GE.GENBA_KM LIKE '" & m_TopWildCard & EscapeLiteral(strBuf) & "%' COLLATE Japanese_CI_AS) "
                         End If
                     Next
                 Case enmAimai.Nm
                     Dim aryKana As String() = PI_Bassui
                     For Each strBuf As String In aryKana
                         If strBuf <> "" Then
-                            strWhere = strWhere & " AND ((GE.GENBA_NM1 LIKE '" & m_TopWiidCard & EscapeLiteral(strBuf) & "%' COLLATE Japanese_CI_AS) OR (GE.GENBA_NM2 LIKE '" & m_TopWiidCard & EscapeLiteral(strBuf) & "%' COLLATE Japanese_CI_AS))"
+                            strWhere = strWhere & " AND ((GE.GENBA_NM1 LIKE '" & m_TopWildCard & EscapeLiteral(strBuf) & "%' COLLATE Japanese_CI_AS) OR (GE.GENBA_NM2 LIKE '" & m_TopWildCard & EscapeLiteral(strBuf) & "%' COLLATE Japanese_CI_AS))"
                         End If
                     Next
 
@@ -431,21 +431,21 @@ Partial Public Class FRM_FK02_001
                     Dim aryKana As String() = PI_Bassui
                     For Each strBuf As String In aryKana
                         If strBuf <> "" Then
-                            strWhere = strWhere & " AND (SK.SIRSK_CD LIKE '" & m_TopWiidCard & EscapeLiteral(strBuf) & "%') "
+                            strWhere = strWhere & " AND (SK.SIRSK_CD LIKE '" & m_TopWildCard & EscapeLiteral(strBuf) & "%') "
                         End If
                     Next
                 Case enmAimai.Km
                     Dim aryKana As String() = PI_Bassui
                     For Each strBuf As String In aryKana
                         If strBuf <> "" Then
-                            strWhere = strWhere & " AND (SK.SIRSK_KM LIKE '" & m_TopWiidCard & EscapeLiteral(strBuf) & "%' COLLATE Japanese_CI_AS) "
+                            strWhere = strWhere & " AND (SK.SIRSK_KM LIKE '" & m_TopWildCard & EscapeLiteral(strBuf) & "%' COLLATE Japanese_CI_AS) "
                         End If
                     Next
                 Case enmAimai.Nm
                     Dim aryKana As String() = PI_Bassui
                     For Each strBuf As String In aryKana
                         If strBuf <> "" Then
-                            strWhere = strWhere & " AND ((SK.SIRSK_NM1 LIKE '" & m_TopWiidCard & EscapeLiteral(strBuf) & "%' COLLATE Japanese_CI_AS) OR (SK.SIRSK_NM2 LIKE '" & m_TopWiidCard & EscapeLiteral(strBuf) & "%' COLLATE Japanese_CI_AS))"
+                            strWhere = strWhere & " AND ((SK.SIRSK_NM1 LIKE '" & m_TopWildCard & EscapeLiteral(strBuf) & "%' COLLATE Japanese_CI_AS) OR (SK.SIRSK_NM2 LIKE '" & m_TopWildCard & EscapeLiteral(strBuf) & "%' COLLATE Japanese_CI_AS))"
                         End If
                     Next
 
@@ -531,21 +531,21 @@ Partial Public Class FRM_FK02_001
                     Dim aryKana As String() = PI_Bassui
                     For Each strBuf As String In aryKana
                         If strBuf <> "" Then
-                            strWhere = strWhere & " AND (SK.SIRSK_CD LIKE '" & m_TopWiidCard & EscapeLiteral(strBuf) & "%') "
+                            strWhere = strWhere & " AND (SK.SIRSK_CD LIKE '" & m_TopWildCard & EscapeLiteral(strBuf) & "%') "
                         End If
                     Next
                 Case enmAimai.Km
                     Dim aryKana As String() = PI_Bassui
                     For Each strBuf As String In aryKana
                         If strBuf <> "" Then
-                            strWhere = strWhere & " AND (SK.SIRSK_KM LIKE '" & m_TopWiidCard & EscapeLiteral(strBuf) & "%' COLLATE Japanese_CI_AS) "
+                            strWhere = strWhere & " AND (SK.SIRSK_KM LIKE '" & m_TopWildCard & EscapeLiteral(strBuf) & "%' COLLATE Japanese_CI_AS) "
                         End If
                     Next
                 Case enmAimai.Nm
                     Dim aryKana As String() = PI_Bassui
                     For Each strBuf As String In aryKana
                         If strBuf <> "" Then
-                            strWhere = strWhere & " AND ((SK.SIRSK_NM1 LIKE '" & m_TopWiidCard & EscapeLiteral(strBuf) & "%' COLLATE Japanese_CI_AS) OR (SK.SIRSK_NM2 LIKE '" & m_TopWiidCard & EscapeLiteral(strBuf) & "%' COLLATE Japanese_CI_AS))"
+                            strWhere = strWhere & " AND ((SK.SIRSK_NM1 LIKE '" & m_TopWildCard & EscapeLiteral(strBuf) & "%' COLLATE Japanese_CI_AS) OR (SK.SIRSK_NM2 LIKE '" & m_TopWildCard & EscapeLiteral(strBuf) & "%' COLLATE Japanese_CI_AS))"
                         End If
                     Next
 

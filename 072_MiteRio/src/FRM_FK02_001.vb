@@ -62,7 +62,7 @@ Partial Public Class FRM_FK02_001
     '-------------------------------------------------------------------------------
     ' メンバー変数定義
     '-------------------------------------------------------------------------------
-    Private m_TopWiidCard As String
+    Private m_TopWildCard As String
 
     Private m_Aimai As FRM_FK02_001.enmAimai
 

@@ -52,16 +52,16 @@ Partial Public Class FRM_FK02_001
                     For Each strKey In PI_Bassui
                         If strKey <> "" Then
                             ' Each non-empty key adds its own AND, so a row must match every key.
-                            ' Example: key "AB" gives NOUNYU_CD LIKE m_TopWiidCard + "AB%", a
-                            ' prefix match unless m_TopWiidCard adds more.
-                            strWhere &= " AND (NN.NOUNYU_CD LIKE '" & m_TopWiidCard & strKey.Replace("'", "''") & "%') "
+                            ' Example: key "AB" gives NOUNYU_CD LIKE m_TopWildCard + "AB%", a
+                            ' prefix match unless m_TopWildCard adds more.
+                            strWhere &= " AND (NN.NOUNYU_CD LIKE '" & m_TopWildCard & strKey.Replace("'", "''") & "%') "
                         End If
                     Next
 
                 Case enmAimai.Km
                     For Each strKey In PI_Bassui
                         If strKey <> "" Then
-                            strWhere &= " AND (NN.NOUNYU_KM LIKE '" & m_TopWiidCard & strKey.Replace("'", "''") & "%') "
+                            strWhere &= " AND (NN.NOUNYU_KM LIKE '" & m_TopWildCard & strKey.Replace("'", "''") & "%') "
                         End If
                     Next
 
@@ -70,7 +70,7 @@ Partial Public Class FRM_FK02_001
                         If strKey <> "" Then
                             ' A key may match either name column, but separate keys are still
                             ' ANDed, so one key can hit NM1 and another NM2.
-                            strWhere &= " AND ((NN.NOUNYU_NM1 LIKE '" & m_TopWiidCard & strKey.Replace("'", "''") & "%') OR (NN.NOUNYU_NM2 LIKE '" & m_TopWiidCard & strKey.Replace("'", "''") & "%'))"
+                            strWhere &= " AND ((NN.NOUNYU_NM1 LIKE '" & m_TopWildCard & strKey.Replace("'", "''") & "%') OR (NN.NOUNYU_NM2 LIKE '" & m_TopWildCard & strKey.Replace("'", "''") & "%'))"
                         End If
                     Next
             End Select
@@ -151,21 +151,21 @@ Partial Public Class FRM_FK02_001
                 Case enmAimai.Cd
                     For Each strKey In PI_Bassui
                         If strKey <> "" Then
-                            strWhere &= " AND (CS.CHOKUSO_CD LIKE '" & m_TopWiidCard & strKey.Replace("'", "''") & "%') "
+                            strWhere &= " AND (CS.CHOKUSO_CD LIKE '" & m_TopWildCard & strKey.Replace("'", "''") & "%') "
                         End If
                     Next
 
                 Case enmAimai.Km
                     For Each strKey In PI_Bassui
                         If strKey <> "" Then
-                            strWhere &= " AND (CS.CHOKUSO_KM LIKE '" & m_TopWiidCard & strKey.Replace("'", "''") & "%') "
+                            strWhere &= " AND (CS.CHOKUSO_KM LIKE '" & m_TopWildCard & strKey.Replace("'", "''") & "%') "
                         End If
                     Next
 
                 Case enmAimai.Nm
                     For Each strKey In PI_Bassui
                         If strKey <> "" Then
-                            strWhere &= " AND ((CS.CHOKUSO_NM1 LIKE '" & m_TopWiidCard & strKey.Replace("'", "''") & "%') OR (CS.CHOKUSO_NM2 LIKE '" & m_TopWiidCard & strKey.Replace("'", "''") & "%'))"
+                            strWhere &= " AND ((CS.CHOKUSO_NM1 LIKE '" & m_TopWildCard & strKey.Replace("'", "''") & "%') OR (CS.CHOKUSO_NM2 LIKE '" & m_TopWildCard & strKey.Replace("'", "''") & "%'))"
                         End If
                     Next
             End Select
@@ -230,21 +230,21 @@ Partial Public Class FRM_FK02_001
                 Case enmAimai.Cd
                     For Each strKey In PI_Bassui
                         If strKey <> "" Then
-                            strWhere &= " AND (US.UNSOU_CD LIKE '" & m_TopWiidCard & strKey.Replace("'", "''") & "%') "
+                            strWhere &= " AND (US.UNSOU_CD LIKE '" & m_TopWildCard & strKey.Replace("'", "''") & "%') "
                         End If
                     Next
 
                 Case enmAimai.Km
                     For Each strKey In PI_Bassui
                         If strKey <> "" Then
-                            strWhere &= " AND (US.UNSOU_KM LIKE '" & m_TopWiidCard & strKey.Replace("'", "''") & "%') "
+                            strWhere &= " AND (US.UNSOU_KM LIKE '" & m_TopWildCard & strKey.Replace("'", "''") & "%') "
                         End If
                     Next
 
                 Case enmAimai.Nm
                     For Each strKey In PI_Bassui
                         If strKey <> "" Then
-                            strWhere &= " AND (US.UNSOU_NM LIKE '" & m_TopWiidCard & strKey.Replace("'", "''") & "%') "
+                            strWhere &= " AND (US.UNSOU_NM LIKE '" & m_TopWildCard & strKey.Replace("'", "''") & "%') "
                         End If
                     Next
             End Select
@@ -304,21 +304,21 @@ Partial Public Class FRM_FK02_001
                 Case enmAimai.Cd
                     For Each strKey In PI_Bassui
                         If strKey <> "" Then
-                            strWhere &= " AND (SF.SOUFU_CD LIKE '" & m_TopWiidCard & strKey.Replace("'", "''") & "%') "
+                            strWhere &= " AND (SF.SOUFU_CD LIKE '" & m_TopWildCard & strKey.Replace("'", "''") & "%') "
                         End If
                     Next
 
                 Case enmAimai.Km
                     For Each strKey In PI_Bassui
                         If strKey <> "" Then
-                            strWhere &= " AND (SF.SOUFU_KM LIKE '" & m_TopWiidCard & strKey.Replace("'", "''") & "%') "
+                            strWhere &= " AND (SF.SOUFU_KM LIKE '" & m_TopWildCard & strKey.Replace("'", "''") & "%') "
                         End If
                     Next
 
                 Case enmAimai.Nm
                     For Each strKey In PI_Bassui
                         If strKey <> "" Then
-                            strWhere &= " AND ((SF.SOUFU_NM1 LIKE '" & m_TopWiidCard & strKey.Replace("'", "''") & "%') OR (SF.SOUFU_NM2 LIKE '" & m_TopWiidCard & strKey.Replace("'", "''") & "%'))"
+                            strWhere &= " AND ((SF.SOUFU_NM1 LIKE '" & m_TopWildCard & strKey.Replace("'", "''") & "%') OR (SF.SOUFU_NM2 LIKE '" & m_TopWildCard & strKey.Replace("'", "''") & "%'))"
                         End If
                     Next
             End Select
@@ -491,21 +491,21 @@ Partial Public Class FRM_FK02_001
                 Case enmAimai.Cd
                     For Each strKey In PI_Bassui
                         If strKey <> "" Then
-                            strWhere &= " AND (HN.HIN_CD LIKE '" & m_TopWiidCard & strKey.Replace("'", "''") & "%') "
+                            strWhere &= " AND (HN.HIN_CD LIKE '" & m_TopWildCard & strKey.Replace("'", "''") & "%') "
                         End If
                     Next
 
                 Case enmAimai.Km
                     For Each strKey In PI_Bassui
                         If strKey <> "" Then
-                            strWhere &= " AND (HN.HIN_KM LIKE '" & m_TopWiidCard & strKey.Replace("'", "''") & "%') "
+                            strWhere &= " AND (HN.HIN_KM LIKE '" & m_TopWildCard & strKey.Replace("'", "''") & "%') "
                         End If
                     Next
 
                 Case enmAimai.Nm
                     For Each strKey In PI_Bassui
                         If strKey <> "" Then
-                            strWhere &= " AND (HN.HIN_NM LIKE '" & m_TopWiidCard & strKey.Replace("'", "''") & "%') "
+                            strWhere &= " AND (HN.HIN_NM LIKE '" & m_TopWildCard & strKey.Replace("'", "''") & "%') "
                         End If
                     Next
             End Select
@@ -635,7 +635,7 @@ Partial Public Class FRM_FK02_001
                 Case enmAimai.Cd
                     For Each strKey In PI_Bassui
                         If strKey <> "" Then
-                            strWhere &= " AND (TY.TEKI_CD LIKE '" & m_TopWiidCard & strKey.Replace("'", "''") & "%') "
+                            strWhere &= " AND (TY.TEKI_CD LIKE '" & m_TopWildCard & strKey.Replace("'", "''") & "%') "
                         End If
                     Next
 
@@ -643,7 +643,7 @@ Partial Public Class FRM_FK02_001
                 Case enmAimai.Nm
                     For Each strKey In PI_Bassui
                         If strKey <> "" Then
-                            strWhere &= " AND ((TY.TEKI_NM1 LIKE '" & m_TopWiidCard & strKey.Replace("'", "''") & "%') OR (TY.TEKI_NM2 LIKE '" & m_TopWiidCard & strKey.Replace("'", "''") & "%'))"
+                            strWhere &= " AND ((TY.TEKI_NM1 LIKE '" & m_TopWildCard & strKey.Replace("'", "''") & "%') OR (TY.TEKI_NM2 LIKE '" & m_TopWildCard & strKey.Replace("'", "''") & "%'))"
                         End If
                     Next
             End Select
@@ -703,7 +703,7 @@ Partial Public Class FRM_FK02_001
                 Case enmAimai.Cd
                     For Each strKey In PI_Bassui
                         If strKey <> "" Then
-                            strWhere &= " AND (KO.KOZA_CD LIKE '" & m_TopWiidCard & strKey.Replace("'", "''") & "%') "
+                            strWhere &= " AND (KO.KOZA_CD LIKE '" & m_TopWildCard & strKey.Replace("'", "''") & "%') "
                         End If
                     Next
 
@@ -712,14 +712,14 @@ Partial Public Class FRM_FK02_001
                         If strKey <> "" Then
                             ' This is the only key here passed through Com06_ForSql instead of
                             ' doubling quotes.
-                            strWhere &= " AND (KO.KANAMEIGI LIKE '" & m_TopWiidCard & Com06_ForSql(strKey, False) & "%') "
+                            strWhere &= " AND (KO.KANAMEIGI LIKE '" & m_TopWildCard & Com06_ForSql(strKey, False) & "%') "
                         End If
                     Next
 
                 Case enmAimai.Nm
                     For Each strKey In PI_Bassui
                         If strKey <> "" Then
-                            strWhere &= " AND (KO.KOZA_NM LIKE '" & m_TopWiidCard & strKey.Replace("'", "''") & "%')"
+                            strWhere &= " AND (KO.KOZA_NM LIKE '" & m_TopWildCard & strKey.Replace("'", "''") & "%')"
                         End If
                     Next
             End Select

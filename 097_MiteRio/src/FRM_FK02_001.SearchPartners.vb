@@ -195,13 +195,13 @@ Partial Public Class FRM_FK02_001
                     ' LIKE '12%'.
                     For Each strWord In PI_Bassui
                         If strWord <> "" Then
-                            strWhere = strWhere & " AND (TK.TOKSK_CD LIKE '" & m_TopWiidCard & strWord.Replace("'", "''") & "%') "
+                            strWhere = strWhere & " AND (TK.TOKSK_CD LIKE '" & m_TopWildCard & strWord.Replace("'", "''") & "%') "
                         End If
                     Next
                 Case enmAimai.Km
                     For Each strWord In PI_Bassui
                         If strWord <> "" Then
-                            strWhere = strWhere & " AND (TK.TOKSK_KM LIKE '" & m_TopWiidCard & strWord.Replace("'", "''") & "%') "
+                            strWhere = strWhere & " AND (TK.TOKSK_KM LIKE '" & m_TopWildCard & strWord.Replace("'", "''") & "%') "
                         End If
                     Next
                 Case enmAimai.Nm
@@ -209,7 +209,7 @@ Partial Public Class FRM_FK02_001
                         If strWord <> "" Then
                             ' A word may match either name column, but each word must still match
                             ' one of them.
-                            strWhere = strWhere & " AND ((TK.TOKSK_NM1 LIKE '" & m_TopWiidCard & strWord.Replace("'", "''") & "%') OR (TK.TOKSK_NM2 LIKE '" & m_TopWiidCard & strWord.Replace("'", "''") & "%'))"
+                            strWhere = strWhere & " AND ((TK.TOKSK_NM1 LIKE '" & m_TopWildCard & strWord.Replace("'", "''") & "%') OR (TK.TOKSK_NM2 LIKE '" & m_TopWildCard & strWord.Replace("'", "''") & "%'))"
                         End If
                     Next
             End Select
@@ -283,19 +283,19 @@ Partial Public Class FRM_FK02_001
                 Case enmAimai.Cd
                     For Each strWord In PI_Bassui
                         If strWord <> "" Then
-                            strWhere = strWhere & " AND (TK.TOKSK_CD LIKE '" & m_TopWiidCard & strWord.Replace("'", "''") & "%') "
+                            strWhere = strWhere & " AND (TK.TOKSK_CD LIKE '" & m_TopWildCard & strWord.Replace("'", "''") & "%') "
                         End If
                     Next
                 Case enmAimai.Km
                     For Each strWord In PI_Bassui
                         If strWord <> "" Then
-                            strWhere = strWhere & " AND (TK.TOKSK_KM LIKE '" & m_TopWiidCard & strWord.Replace("'", "''") & "%') "
+                            strWhere = strWhere & " AND (TK.TOKSK_KM LIKE '" & m_TopWildCard & strWord.Replace("'", "''") & "%') "
                         End If
                     Next
                 Case enmAimai.Nm
                     For Each strWord In PI_Bassui
                         If strWord <> "" Then
-                            strWhere = strWhere & " AND ((TK.TOKSK_NM1 LIKE '" & m_TopWiidCard & strWord.Replace("'", "''") & "%') OR (TK.TOKSK_NM2 LIKE '" & m_TopWiidCard & strWord.Replace("'", "''") & "%'))"
+                            strWhere = strWhere & " AND ((TK.TOKSK_NM1 LIKE '" & m_TopWildCard & strWord.Replace("'", "''") & "%') OR (TK.TOKSK_NM2 LIKE '" & m_TopWildCard & strWord.Replace("'", "''") & "%'))"
                         End If
                     Next
             End Select
@@ -364,13 +364,13 @@ Partial Public Class FRM_FK02_001
                         If strWord <> "" Then
                             ' Each non-empty word must match the supplier code. The lead wildcard
                             ' decides whether the match is a prefix match or a contains match.
-                            strWhere = strWhere & " AND (SK.SIRSK_CD LIKE '" & m_TopWiidCard & strWord.Replace("'", "''") & "%') "
+                            strWhere = strWhere & " AND (SK.SIRSK_CD LIKE '" & m_TopWildCard & strWord.Replace("'", "''") & "%') "
                         End If
                     Next
                 Case enmAimai.Km
                     For Each strWord In PI_Bassui
                         If strWord <> "" Then
-                            strWhere = strWhere & " AND (SK.SIRSK_KM LIKE '" & m_TopWiidCard & strWord.Replace("'", "''") & "%') "
+                            strWhere = strWhere & " AND (SK.SIRSK_KM LIKE '" & m_TopWildCard & strWord.Replace("'", "''") & "%') "
                         End If
                     Next
                 Case enmAimai.Nm
@@ -378,7 +378,7 @@ Partial Public Class FRM_FK02_001
                         If strWord <> "" Then
                             ' A word may match either supplier name column, and every word must
                             ' match.
-                            strWhere = strWhere & " AND ((SK.SIRSK_NM1 LIKE '" & m_TopWiidCard & strWord.Replace("'", "''") & "%') OR (SK.SIRSK_NM2 LIKE '" & m_TopWiidCard & strWord.Replace("'", "''") & "%'))"
+                            strWhere = strWhere & " AND ((SK.SIRSK_NM1 LIKE '" & m_TopWildCard & strWord.Replace("'", "''") & "%') OR (SK.SIRSK_NM2 LIKE '" & m_TopWildCard & strWord.Replace("'", "''") & "%'))"
                         End If
                     Next
             End Select
@@ -448,19 +448,19 @@ Partial Public Class FRM_FK02_001
                 Case enmAimai.Cd
                     For Each strWord In PI_Bassui
                         If strWord <> "" Then
-                            strWhere = strWhere & " AND (SK.SIRSK_CD LIKE '" & m_TopWiidCard & strWord.Replace("'", "''") & "%') "
+                            strWhere = strWhere & " AND (SK.SIRSK_CD LIKE '" & m_TopWildCard & strWord.Replace("'", "''") & "%') "
                         End If
                     Next
                 Case enmAimai.Km
                     For Each strWord In PI_Bassui
                         If strWord <> "" Then
-                            strWhere = strWhere & " AND (SK.SIRSK_KM LIKE '" & m_TopWiidCard & strWord.Replace("'", "''") & "%') "
+                            strWhere = strWhere & " AND (SK.SIRSK_KM LIKE '" & m_TopWildCard & strWord.Replace("'", "''") & "%') "
                         End If
                     Next
                 Case enmAimai.Nm
                     For Each strWord In PI_Bassui
                         If strWord <> "" Then
-                            strWhere = strWhere & " AND ((SK.SIRSK_NM1 LIKE '" & m_TopWiidCard & strWord.Replace("'", "''") & "%') OR (SK.SIRSK_NM2 LIKE '" & m_TopWiidCard & strWord.Replace("'", "''") & "%'))"
+                            strWhere = strWhere & " AND ((SK.SIRSK_NM1 LIKE '" & m_TopWildCard & strWord.Replace("'", "''") & "%') OR (SK.SIRSK_NM2 LIKE '" & m_TopWildCard & strWord.Replace("'", "''") & "%'))"
                         End If
                     Next
             End Select

@@ -34,7 +34,7 @@ Partial Public Class FRM_FK02_001
     Private Const C_RM_WIDTH As Integer = 150
     Private Const C_OTHER_WIDTH As Integer = 70
 
-    Private m_TopWiidCard As String
+    Private m_TopWildCard As String
 
     ''' <summary>
     ''' An enum field starts at value 0 until set, and 0 need not be a named member of the enum.
