@@ -3,13 +3,13 @@ Imports GrapeCity.Win.Editors
 Public Class Ctl_GcCdBox
     Inherits GcTextBox
     ''' <summary>今のフォアカラー(フォーカスあり)</summary>
-    Protected m_fucusForeColor As Color
+    Protected m_focusForeColor As Color
     ''' <summary>今のバックカラー(フォーカスあり)</summary>
-    Protected m_fucusBackColor As Color
+    Protected m_focusBackColor As Color
     ''' <summary>今のフォアカラー(フォーカスなし)</summary>
-    Protected m_unfucusForeColor As Color
+    Protected m_unfocusForeColor As Color
     ''' <summary>今のバックカラー(フォーカスなし)</summary>
-    Protected m_unfucusBackColor As Color
+    Protected m_unfocusBackColor As Color
     ''' <summary>今のフォアカラー(ロック)</summary>
     Protected m_lockedForeColor As Color
     ''' <summary>今のバックカラー(ロック)</summary>
@@ -413,14 +413,14 @@ Public Class Ctl_GcCdBox
     ''' <summary>初期処理</summary>
     Private Sub initializeCollections()
         '基本情報の取得
-        m_fucusForeColor = CtlDef.fucusForeColor()
+        m_focusForeColor = CtlDef.fucusForeColor()
         ' The colors are read once at construction. Later changes in CtlDef do not reach boxes
         ' that already exist.
-        m_fucusBackColor = CtlDef.fucusBackColor()
+        m_focusBackColor = CtlDef.fucusBackColor()
         ' Read once here; Leave and ReadOnlyChanged use this value.
-        m_unfucusForeColor = CtlDef.unfucusForeColor()
+        m_unfocusForeColor = CtlDef.unfucusForeColor()
         ' Read once here; Leave and ReadOnlyChanged use this value.
-        m_unfucusBackColor = CtlDef.unfucusBackColor()
+        m_unfocusBackColor = CtlDef.unfucusBackColor()
         ' Read once here; ReadOnlyChanged uses this value when the box is locked.
         m_lockedForeColor = CtlDef.lockedForeColor()
         ' The locked colors are applied in ReadOnlyChanged.
@@ -484,8 +484,8 @@ Public Class Ctl_GcCdBox
         ' Focus colors apply only when editable. A locked box keeps its locked colors on Enter.
         If [ReadOnly] = False Then
             ' Entering an unlocked box switches it to the focus colors.
-            ForeColor = m_fucusForeColor
-            BackColor = m_fucusBackColor
+            ForeColor = m_focusForeColor
+            BackColor = m_focusBackColor
         Else
             ' On a locked box, entering clears the name fields m_Rm, m_Nm1 and m_Nm2, while the
             ' labels keep their text.
@@ -523,8 +523,8 @@ Public Class Ctl_GcCdBox
         ' A locked box keeps the colors set in ReadOnlyChanged when focus leaves.
         If [ReadOnly] = False Then
             ' Leaving an unlocked box switches it back to the unfocused colors.
-            ForeColor = m_unfucusForeColor
-            BackColor = m_unfucusBackColor
+            ForeColor = m_unfocusForeColor
+            BackColor = m_unfocusBackColor
         End If
     End Sub
 
@@ -552,12 +552,12 @@ Public Class Ctl_GcCdBox
             ' Enter and Leave do not fire on unlocking, so the colors are chosen here from the
             ' current focus.
             If Focused = True Then
-                ForeColor = m_fucusForeColor
-                BackColor = m_fucusBackColor
+                ForeColor = m_focusForeColor
+                BackColor = m_focusBackColor
             Else
                 ' An unfocused, unlocked box uses the unfocused colors.
-                ForeColor = m_unfucusForeColor
-                BackColor = m_unfucusBackColor
+                ForeColor = m_unfocusForeColor
+                BackColor = m_unfocusBackColor
             End If
         End If
     End Sub

@@ -6,10 +6,10 @@ Imports GrapeCity.Win.Editors
 Public Class Ctl_GcCdBox
     Inherits GrapeCity.Win.Editors.GcTextBox
 
-    Protected m_fucusForeColor As Color
-    Protected m_fucusBackColor As Color
-    Protected m_unfucusForeColor As Color
-    Protected m_unfucusBackColor As Color
+    Protected m_focusForeColor As Color
+    Protected m_focusBackColor As Color
+    Protected m_unfocusForeColor As Color
+    Protected m_unfocusBackColor As Color
     Protected m_lockedForeColor As Color
     Protected m_lockedBackColor As Color
     Public m_PreCheckCd As String
@@ -36,10 +36,10 @@ Public Class Ctl_GcCdBox
     ''' code, lookup on the space keys, orgSiyoFlg of SiyoAll and orgNeedHinKouseihinFl of -1.
     ''' </summary>
     Private Sub initializeCollections()
-        m_fucusForeColor = CtlDef.fucusForeColor
-        m_fucusBackColor = CtlDef.fucusBackColor
-        m_unfucusForeColor = CtlDef.unfucusForeColor
-        m_unfucusBackColor = CtlDef.unfucusBackColor
+        m_focusForeColor = CtlDef.fucusForeColor
+        m_focusBackColor = CtlDef.fucusBackColor
+        m_unfocusForeColor = CtlDef.unfucusForeColor
+        m_unfocusBackColor = CtlDef.unfucusBackColor
         m_lockedForeColor = CtlDef.lockedForeColor
         m_lockedBackColor = CtlDef.lockedBackColor
 
@@ -343,8 +343,8 @@ Public Class Ctl_GcCdBox
         ' are not touched.
         If Me.ReadOnly = False Then
 
-            Me.ForeColor = m_fucusForeColor
-            Me.BackColor = m_fucusBackColor
+            Me.ForeColor = m_focusForeColor
+            Me.BackColor = m_focusBackColor
 
         Else
 
@@ -378,8 +378,8 @@ Public Class Ctl_GcCdBox
     Private Sub Ctl_CdBox_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Leave
         If Me.ReadOnly = False Then
 
-            Me.ForeColor = m_unfucusForeColor
-            Me.BackColor = m_unfucusBackColor
+            Me.ForeColor = m_unfocusForeColor
+            Me.BackColor = m_unfocusBackColor
 
         End If
     End Sub
@@ -405,13 +405,13 @@ Public Class Ctl_GcCdBox
 
             If Me.Focused = True Then
 
-                Me.ForeColor = m_fucusForeColor
-                Me.BackColor = m_fucusBackColor
+                Me.ForeColor = m_focusForeColor
+                Me.BackColor = m_focusBackColor
 
             Else
 
-                Me.ForeColor = m_unfucusForeColor
-                Me.BackColor = m_unfucusBackColor
+                Me.ForeColor = m_unfocusForeColor
+                Me.BackColor = m_unfocusBackColor
 
             End If
         End If
