@@ -277,7 +277,7 @@ Partial Public Class ProductionHistoryForm
         Dim iFunc_ErrSts As Integer = -255
 
         '隙間の色
-        Dim dgvPaintColor無地EntryablCell As Color = CtlDef.unfucusBackColor
+        Dim dgvPaintColor無地EntryablCell As Color = CtlDef.unfocusBackColor
 
         ' These two colours fill the second and third rows of each detail block.
         Dim dgvPaintColor原価区分 As System.Drawing.Color = System.Drawing.Color.FromArgb(CType((192), System.Int32), CType((255), System.Int32), CType((255), System.Int32))
@@ -309,7 +309,7 @@ Partial Public Class ProductionHistoryForm
                         .Cells(ii, 4, ii, m_SpdInfo.ColCnt_Dsp - 1).BackColor = dgvPaintColor無地EntryablCell
                         .Cells(ii + 1, 4, ii + 1, m_SpdInfo.ColCnt_Dsp - 1).BackColor = dgvPaintColor原価区分
                         .Cells(ii + 2, 4, ii + 2, m_SpdInfo.ColCnt_Dsp - 1).BackColor = dgvPaintColor材料倉庫
-                        .Cells(ii + 3, 4, ii + 3, m_SpdInfo.ColCnt_Dsp - 1).BackColor = CtlDef.unfucusBackColor
+                        .Cells(ii + 3, 4, ii + 3, m_SpdInfo.ColCnt_Dsp - 1).BackColor = CtlDef.unfocusBackColor
                     End With
 
                     ' The second and third rows of each block are visible only when their global

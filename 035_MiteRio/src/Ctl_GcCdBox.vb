@@ -413,14 +413,14 @@ Public Class Ctl_GcCdBox
     ''' <summary>初期処理</summary>
     Private Sub initializeCollections()
         '基本情報の取得
-        m_focusForeColor = CtlDef.fucusForeColor()
+        m_focusForeColor = CtlDef.focusForeColor()
         ' The colors are read once at construction. Later changes in CtlDef do not reach boxes
         ' that already exist.
-        m_focusBackColor = CtlDef.fucusBackColor()
+        m_focusBackColor = CtlDef.focusBackColor()
         ' Read once here; Leave and ReadOnlyChanged use this value.
-        m_unfocusForeColor = CtlDef.unfucusForeColor()
+        m_unfocusForeColor = CtlDef.unfocusForeColor()
         ' Read once here; Leave and ReadOnlyChanged use this value.
-        m_unfocusBackColor = CtlDef.unfucusBackColor()
+        m_unfocusBackColor = CtlDef.unfocusBackColor()
         ' Read once here; ReadOnlyChanged uses this value when the box is locked.
         m_lockedForeColor = CtlDef.lockedForeColor()
         ' The locked colors are applied in ReadOnlyChanged.

@@ -296,7 +296,7 @@ Partial Public Class FRM_D53_001
                         txtLeaseEndYmd.ReadOnly = True
                         txtTanCd.ReadOnly = True
                         SetChildCtrlEnabled(CType(pnlHd_Henk, Control), False)
-                        pnlKensyuYmd.BackColor = CtlDef.unfucusBackColor
+                        pnlKensyuYmd.BackColor = CtlDef.unfocusBackColor
                     Else
                         If m_KanrenExist.SeibiHd Then
                             txtSoukoCd.ReadOnly = True
@@ -307,7 +307,7 @@ Partial Public Class FRM_D53_001
                         txtLeaseEndYmd.ReadOnly = False
                         txtTanCd.ReadOnly = False
                         SetChildCtrlEnabled(CType(pnlHd_Henk, Control), True)
-                        pnlKensyuYmd.BackColor = CtlDef.unfucusBackColor
+                        pnlKensyuYmd.BackColor = CtlDef.unfocusBackColor
                     End If
                     ' This runs after the tier block above and overrides its txtKensyuYmd setting.
                     ' The date is editable only when values may be edited and the confirm box is
@@ -319,7 +319,7 @@ Partial Public Class FRM_D53_001
                             txtKensyuYmd.ReadOnly = True
                         Else
                             chkKensyuKakutei.Enabled = True
-                            pnlKensyuYmd.BackColor = CtlDef.unfucusBackColor
+                            pnlKensyuYmd.BackColor = CtlDef.unfocusBackColor
                             txtKensyuYmd.ReadOnly = False
                         End If
                     Else

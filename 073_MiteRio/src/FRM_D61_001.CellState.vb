@@ -29,9 +29,9 @@ Partial Public Class FRM_D61_001
         Dim iColor_Disable As System.Drawing.Color
         Dim iColor_Editable2 As System.Drawing.Color
         ' Light cyan marks order and customer fields, orange marks stock quantity fields, and
-        ' CtlDef.unfucusBackColor is passed for the rest.
+        ' CtlDef.unfocusBackColor is passed for the rest.
         iColor_Editable = System.Drawing.Color.FromArgb(192, 255, 255)
-        iColor_Disable = CtlDef.unfucusBackColor
+        iColor_Disable = CtlDef.unfocusBackColor
         iColor_Editable2 = System.Drawing.Color.FromArgb(255, 224, 192)
 
         Try

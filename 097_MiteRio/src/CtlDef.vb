@@ -8,28 +8,28 @@ Imports GrapeCity.Win.Editors
 Public Module CtlDef
 
     ''' <summary>Text colour of an editable control while it has the focus.</summary>
-    Public ReadOnly Property fucusForeColor As Color
+    Public ReadOnly Property focusForeColor As Color
         Get
             Return Color.Black
         End Get
     End Property
 
     ''' <summary>Background of an editable control while it has the focus (light yellow).</summary>
-    Public ReadOnly Property fucusBackColor As Color
+    Public ReadOnly Property focusBackColor As Color
         Get
             Return Color.FromArgb(255, 255, 153)
         End Get
     End Property
 
     ''' <summary>Text colour of an editable control without the focus.</summary>
-    Public ReadOnly Property unfucusForeColor As Color
+    Public ReadOnly Property unfocusForeColor As Color
         Get
             Return Color.Black
         End Get
     End Property
 
     ''' <summary>Background of an editable control without the focus.</summary>
-    Public ReadOnly Property unfucusBackColor As Color
+    Public ReadOnly Property unfocusBackColor As Color
         Get
             Return Color.White
         End Get
@@ -158,8 +158,8 @@ Friend NotInheritable Class GcColorSwitcher
 
     Public Sub New(ByVal PI_Editor As EditBase)
         m_Editor = PI_Editor
-        PI_Editor.ForeColor = CtlDef.unfucusForeColor
-        PI_Editor.BackColor = CtlDef.unfucusBackColor
+        PI_Editor.ForeColor = CtlDef.unfocusForeColor
+        PI_Editor.BackColor = CtlDef.unfocusBackColor
         PI_Editor.DisabledForeColor = CtlDef.lockedForeColor
         PI_Editor.DisabledBackColor = CtlDef.lockedBackColor
         AddHandler PI_Editor.Enter, AddressOf OnEnter
@@ -169,15 +169,15 @@ Friend NotInheritable Class GcColorSwitcher
 
     Private Sub OnEnter(ByVal sender As Object, ByVal e As EventArgs)
         If Not m_Editor.ReadOnly Then
-            m_Editor.ForeColor = CtlDef.fucusForeColor
-            m_Editor.BackColor = CtlDef.fucusBackColor
+            m_Editor.ForeColor = CtlDef.focusForeColor
+            m_Editor.BackColor = CtlDef.focusBackColor
         End If
     End Sub
 
     Private Sub OnLeave(ByVal sender As Object, ByVal e As EventArgs)
         If Not m_Editor.ReadOnly Then
-            m_Editor.ForeColor = CtlDef.unfucusForeColor
-            m_Editor.BackColor = CtlDef.unfucusBackColor
+            m_Editor.ForeColor = CtlDef.unfocusForeColor
+            m_Editor.BackColor = CtlDef.unfocusBackColor
         End If
     End Sub
 
@@ -189,11 +189,11 @@ Friend NotInheritable Class GcColorSwitcher
             m_Editor.ForeColor = CtlDef.lockedForeColor
             m_Editor.BackColor = CtlDef.lockedBackColor
         ElseIf m_Editor.Focused Then
-            m_Editor.ForeColor = CtlDef.fucusForeColor
-            m_Editor.BackColor = CtlDef.fucusBackColor
+            m_Editor.ForeColor = CtlDef.focusForeColor
+            m_Editor.BackColor = CtlDef.focusBackColor
         Else
-            m_Editor.ForeColor = CtlDef.unfucusForeColor
-            m_Editor.BackColor = CtlDef.unfucusBackColor
+            m_Editor.ForeColor = CtlDef.unfocusForeColor
+            m_Editor.BackColor = CtlDef.unfocusBackColor
         End If
     End Sub
 

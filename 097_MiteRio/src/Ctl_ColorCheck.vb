@@ -29,13 +29,13 @@ Friend NotInheritable Class ColorFocusCue
         If Not PI_Apply OrElse m_Shown Then Exit Sub
         m_Saved = PI_Ctl.BackColor
         m_Shown = True
-        PI_Ctl.BackColor = CtlDef.fucusBackColor
+        PI_Ctl.BackColor = CtlDef.focusBackColor
     End Sub
 
     Public Sub Hide(ByVal PI_Ctl As Control)
         If Not m_Shown Then Exit Sub
         m_Shown = False
-        If PI_Ctl.BackColor = CtlDef.fucusBackColor Then PI_Ctl.BackColor = m_Saved
+        If PI_Ctl.BackColor = CtlDef.focusBackColor Then PI_Ctl.BackColor = m_Saved
     End Sub
 
 End Class

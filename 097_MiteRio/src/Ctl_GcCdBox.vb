@@ -36,10 +36,10 @@ Public Class Ctl_GcCdBox
     ''' code, lookup on the space keys, orgSiyoFlg of SiyoAll and orgNeedHinKouseihinFl of -1.
     ''' </summary>
     Private Sub initializeCollections()
-        m_focusForeColor = CtlDef.fucusForeColor
-        m_focusBackColor = CtlDef.fucusBackColor
-        m_unfocusForeColor = CtlDef.unfucusForeColor
-        m_unfocusBackColor = CtlDef.unfucusBackColor
+        m_focusForeColor = CtlDef.focusForeColor
+        m_focusBackColor = CtlDef.focusBackColor
+        m_unfocusForeColor = CtlDef.unfocusForeColor
+        m_unfocusBackColor = CtlDef.unfocusBackColor
         m_lockedForeColor = CtlDef.lockedForeColor
         m_lockedBackColor = CtlDef.lockedBackColor
 
