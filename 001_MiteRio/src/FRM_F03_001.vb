@@ -22,7 +22,7 @@ Public Class FRM_F03_001
     '別プロセスのバックグラウンド処理の起動を行うための構造体
     Private Structure typBgKickInfo
         Dim TaskType As bgKickType
-        Dim TagerPdId As String
+        Dim TargetPgId As String
         Dim ExeFullPath As String
         Dim ExeCmdLine As String
         Dim IsEntryOk As Boolean
@@ -30,7 +30,7 @@ Public Class FRM_F03_001
         Dim ErrMsg As String
         Public Sub Initialize()
             TaskType = bgKickType.Empty
-            TagerPdId = ""
+            TargetPgId = ""
             ExeFullPath = ""
             ExeCmdLine = ""
             IsEntryOk = False

@@ -146,7 +146,7 @@ Partial Public Class CutHistoryForm
 
     Private Structure typBgKickInfo
         Dim TaskType As bgKickType
-        Dim TagerPdId As String
+        Dim TargetPgId As String
         Dim ExeFullPath As String
         Dim ExeCmdLine As String
         Dim IsEntryOk As Boolean
@@ -154,7 +154,7 @@ Partial Public Class CutHistoryForm
         Dim ErrMsg As String
         Public Sub Initialize()
             TaskType = bgKickType.Empty
-            TagerPdId = ""
+            TargetPgId = ""
             ExeFullPath = ""
             ExeCmdLine = ""
             IsEntryOk = False

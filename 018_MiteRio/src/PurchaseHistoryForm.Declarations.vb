@@ -31,7 +31,7 @@ Partial Public Class PurchaseHistoryForm
 
     Private Structure typBgKickInfo
         Dim TaskType As bgKickType '処理タスクタイプ
-        Dim TagerPdId As String     '対象のprogramId(ex DR56_001)
+        Dim TargetPgId As String     '対象のprogramId(ex DR56_001)
         Dim ExeFullPath As String   '実行ドライブパス
         Dim ExeCmdLine As String    '実行コマンドオプション
         Dim IsEntryOk As Boolean    '登録処理が成功し完了
@@ -43,7 +43,7 @@ Partial Public Class PurchaseHistoryForm
         ''' </summary>
         Public Sub Initialize()
             TaskType = bgKickType.Empty
-            TagerPdId = ""
+            TargetPgId = ""
             ExeFullPath = ""
             ExeCmdLine = ""
             IsEntryOk = False

@@ -201,7 +201,7 @@ Partial Public Class FRM_DR01_001
 
     Private Structure typBgKickInfo
         Public TaskType As bgKickType
-        Public TagerPdId As String
+        Public TargetPgId As String
         Public ExeFullPath As String
         Public ExeCmdLine As String
         Public DoujiHtuIdx As Integer   ' ...多重起動可能なキック．対象はPOINT行
@@ -215,7 +215,7 @@ Partial Public Class FRM_DR01_001
         ''' </summary>
         Public Sub Initialize()
             TaskType = bgKickType.Empty
-            TagerPdId = ""
+            TargetPgId = ""
             ExeFullPath = ""
             ExeCmdLine = ""
             DoujiHtuIdx = -1

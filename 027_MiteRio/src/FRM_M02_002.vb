@@ -69,12 +69,12 @@ Public Class FRM_M02_002
     End Structure
 
     ''' <summary>
-    ''' Tracks one launch of the closing-date change program. TagerPdId is the ID to release,
+    ''' Tracks one launch of the closing-date change program. TargetPgId is the ID to release,
     ''' IsEntryOk means the exclusive registration is held, and IsKickOk means the process was
     ''' started.
     ''' </summary>
     Private Structure typBgKickInfo
-        Public TagerPdId As String
+        Public TargetPgId As String
         Public ExeFullPath As String
         Public ExeCmdLine As String
         Public DoujiHtuIdx As Integer
@@ -85,7 +85,7 @@ Public Class FRM_M02_002
         ''' Resets to the "not registered, not launched" state before each launch.
         ''' </summary>
         Public Sub Initialize()
-            TagerPdId = ""
+            TargetPgId = ""
             ExeFullPath = ""
             ExeCmdLine = ""
             DoujiHtuIdx = -1
@@ -967,7 +967,7 @@ Public Class FRM_M02_002
             ' it into a local would drop every flag set below.
             With Me.m_BgKick
                 .Initialize()
-                .TagerPdId = CSTR_DB_EDIT_PG_ID
+                .TargetPgId = CSTR_DB_EDIT_PG_ID
 
                 Dim wH As IntPtr = Me.Handle
                 Dim strTopWinHand As String = String.Empty
@@ -1107,7 +1107,7 @@ Public Class FRM_M02_002
                 Else
                     Me.m_BgKick.IsKickOk = False
                     Me.m_BgKick.IsEntryOk = False
-                    i = FK01_FncClear_PGID(Me.m_BgKick.TagerPdId, strMsg)
+                    i = FK01_FncClear_PGID(Me.m_BgKick.TargetPgId, strMsg)
                     If Not CINT_RET_EXIST.Equals(i) Then
                         MessageBox.Show(strMsg, CSTR_MSGBOX_TITLE,
                                         MessageBoxButtons.OK, MessageBoxIcon.Exclamation)

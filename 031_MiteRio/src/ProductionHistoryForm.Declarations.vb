@@ -226,7 +226,7 @@ Partial Public Class ProductionHistoryForm
         Dim TaskType As bgKickType
 
         ''' <summary>対象の得意先コード</summary>
-        Dim TagerPdId As String
+        Dim TargetPgId As String
 
         ''' <summary>実行プログラムのフルパス名</summary>
         Dim ExeFullPath As String
@@ -253,7 +253,7 @@ Partial Public Class ProductionHistoryForm
             ' A new typBgKickInfo has Nothing strings and DoujiHtuIdx 0. Initialize gives empty
             ' strings and -1 instead, so call it before each use.
             TaskType = bgKickType.Empty
-            TagerPdId = ""
+            TargetPgId = ""
             ExeFullPath = ""
             ExeCmdLine = ""
             DoujiHtuIdx = -1

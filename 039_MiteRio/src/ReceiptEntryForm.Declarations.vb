@@ -12,7 +12,7 @@ Partial Public Class ReceiptEntryForm
 
     Private Structure typBgKickInfo
         Dim TaskType As bgKickType
-        Dim TagerPdId As String
+        Dim TargetPgId As String
         Dim ExeFullPath As String
         Dim ExeCmdLine As String
         Dim DoujiHtuIdx As Integer
@@ -22,7 +22,7 @@ Partial Public Class ReceiptEntryForm
 
         Public Sub Initialize()
             TaskType = bgKickType.Empty
-            TagerPdId = ""
+            TargetPgId = ""
             ExeFullPath = ""
             ExeCmdLine = ""
             ' -1 is the reset value for the index. The flags reset to False and the strings to

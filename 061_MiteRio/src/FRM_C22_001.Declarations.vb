@@ -65,7 +65,7 @@ Partial Public Class FRM_C22_001
         Public TaskType As bgKickType
 
         ''' <summary>検索するタスク名</summary>
-        Public TagerPdId As String
+        Public TargetPgId As String
 
         ''' <summary>タスク検索に使用するフルパス以降(含むプログラム名)</summary>
         Public ExeFullPath As String
@@ -88,7 +88,7 @@ Partial Public Class FRM_C22_001
         ''' </summary>
         Public Sub Initialize()
             Me.TaskType = bgKickType.Empty
-            Me.TagerPdId = ""
+            Me.TargetPgId = ""
             Me.ExeFullPath = ""
             Me.ExeCmdLine = ""
             Me.IsEntryOk = False

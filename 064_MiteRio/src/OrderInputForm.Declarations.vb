@@ -494,7 +494,7 @@ Partial Public Class OrderInputForm
         ' 実行種別
         Public TaskType As bgKickType
 
-        Public TagerPdId As String
+        Public TargetPgId As String
 
         ' 実行コマンド
         Public ExeFullPath As String
@@ -516,7 +516,7 @@ Partial Public Class OrderInputForm
 
         Public Sub Initialize()
             Me.TaskType = bgKickType.Empty
-            Me.TagerPdId = ""
+            Me.TargetPgId = ""
             Me.ExeFullPath = ""
             Me.ExeCmdLine = ""
             ' -1 means no entry in the concurrent-order lists.

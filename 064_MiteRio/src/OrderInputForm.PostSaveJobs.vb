@@ -118,7 +118,7 @@ Partial Public Class OrderInputForm
             With m_BgKick
                 .Initialize()
                 .TaskType = bgKickType.KickSyukko
-                .TagerPdId = C_SYUKKOLST_PGID
+                .TargetPgId = C_SYUKKOLST_PGID
             End With
 
             'トップ画面に遷移
@@ -145,7 +145,7 @@ Partial Public Class OrderInputForm
             End If
 
             'PGIDの登録
-            wkRet = FK01.FK01_FncEntry_PGID(m_BgKick.TagerPdId, wkPg, wkMsg, PO_ErrMsg, False)
+            wkRet = FK01.FK01_FncEntry_PGID(m_BgKick.TargetPgId, wkPg, wkMsg, PO_ErrMsg, False)
 
             ' A positive code means the program is already registered on this or another terminal,
             ' and wkMsg holds its name. A negative code keeps the text set by FK01_FncEntry_PGID.
@@ -196,7 +196,7 @@ Partial Public Class OrderInputForm
                 With m_BgKick
                     .Initialize()
                     .TaskType = bgKickType.KickHtu
-                    .TagerPdId = C_HTUINP_PGID
+                    .TargetPgId = C_HTUINP_PGID
                     .DoujiHtuIdx = 0
                 End With
 
@@ -227,7 +227,7 @@ Partial Public Class OrderInputForm
                 End If
 
                 'PGIDの登録
-                wkRet = FK01.FK01_FncEntry_PGID(m_BgKick.TagerPdId, wkPg, wkMsg, PO_ErrMsg, False)
+                wkRet = FK01.FK01_FncEntry_PGID(m_BgKick.TargetPgId, wkPg, wkMsg, PO_ErrMsg, False)
 
                 If (wkRet <> 0) Then
                     If (wkRet > 0) Then
@@ -274,7 +274,7 @@ Partial Public Class OrderInputForm
                 With m_BgKick
                     .Initialize()
                     .TaskType = bgKickType.KickEditHtu
-                    .TagerPdId = C_HTUINP_PGID
+                    .TargetPgId = C_HTUINP_PGID
                     .DoujiEditHtuIdx = 0
                 End With
 
@@ -301,7 +301,7 @@ Partial Public Class OrderInputForm
                 End If
 
                 'PGIDの登録
-                wkRet = FK01.FK01_FncEntry_PGID(m_BgKick.TagerPdId, wkPg, wkMsg, PO_ErrMsg, False)
+                wkRet = FK01.FK01_FncEntry_PGID(m_BgKick.TargetPgId, wkPg, wkMsg, PO_ErrMsg, False)
 
                 If (wkRet <> 0) Then
                     If (wkRet > 0) Then
@@ -344,7 +344,7 @@ Partial Public Class OrderInputForm
                 With m_BgKick
                     .Initialize()
                     .TaskType = bgKickType.KickDeleteHtu
-                    .TagerPdId = C_HTUINP_PGID
+                    .TargetPgId = C_HTUINP_PGID
                     .DoujiDeleteHtuIdx = 0
                 End With
 
@@ -371,7 +371,7 @@ Partial Public Class OrderInputForm
                 End If
 
                 'PGIDの登録
-                wkRet = FK01.FK01_FncEntry_PGID(m_BgKick.TagerPdId, wkPg, wkMsg, PO_ErrMsg, False)
+                wkRet = FK01.FK01_FncEntry_PGID(m_BgKick.TargetPgId, wkPg, wkMsg, PO_ErrMsg, False)
 
                 If (wkRet <> 0) Then
                     If (wkRet > 0) Then
@@ -532,7 +532,7 @@ Partial Public Class OrderInputForm
                 m_BgKick.IsKickOk = False
                 m_BgKick.IsEntryOk = False
 
-                FK01.FK01_FncClear_PGID(m_BgKick.TagerPdId, PL_ErrMsg)
+                FK01.FK01_FncClear_PGID(m_BgKick.TargetPgId, PL_ErrMsg)
 
                 ' A failed purchase-order launch ends the whole chain, and the clear message still
                 ' reaches m_BgKick.ErrMsg through Finally. For other task types the message is

@@ -723,7 +723,7 @@ exit_function:
             With m_BgKick
                 .Initialize()
                 .TaskType = bgKickType.KickNhn
-                .TagerPdId = C_NHNLST_PGID
+                .TargetPgId = C_NHNLST_PGID
             End With
 
             ' The form is brought to the front and shown before the checks, so any error is
@@ -742,7 +742,7 @@ exit_function:
             End If
 
             '起動中チェック
-            iRtn = FK01_FncEntry_PGID(m_BgKick.TagerPdId, strEntryWk, strEntryPgNm, PO_ErrMsg, False)
+            iRtn = FK01_FncEntry_PGID(m_BgKick.TargetPgId, strEntryWk, strEntryPgNm, PO_ErrMsg, False)
             If iRtn <> 0 Then
                 If iRtn > 0 Then
                     PO_ErrMsg = "他端末もしくは自端末で 『" & strEntryPgNm & "』 が起動されているため、" & vbCrLf _

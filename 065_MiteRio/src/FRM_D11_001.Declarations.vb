@@ -445,7 +445,7 @@ Partial Public Class FRM_D11_001
 
     Private Structure typBgKickInfo
         Dim TaskType As bgKickType
-        Dim TagerPdId As String
+        Dim TargetPgId As String
         Dim ExeFullPath As String
         Dim ExeCmdLine As String
 
@@ -476,7 +476,7 @@ Partial Public Class FRM_D11_001
         ''' </summary>
         Sub Initialize()
             TaskType = bgKickType.Empty
-            TagerPdId = ""
+            TargetPgId = ""
             ExeFullPath = ""
             ExeCmdLine = ""
             DoujiSirIdx = -255

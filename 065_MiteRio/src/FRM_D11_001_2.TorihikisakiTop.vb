@@ -22,7 +22,7 @@ Partial Public Class FRM_D11_001
                 With m_BgKick
                     .Initialize()
                     .TaskType = bgKickType.KickDeleteSir
-                    .TagerPdId = C_SIRINP_PGID
+                    .TargetPgId = C_SIRINP_PGID
                     .DoujiDeleteSirIdx = 0
                 End With
 
@@ -52,7 +52,7 @@ Partial Public Class FRM_D11_001
                     Exit Function
                 End If
 
-                nRtn = FK01_FncEntry_PGID(m_BgKick.TagerPdId, strLockSysId, strLockPcNm, PO_ErrMsg, False)
+                nRtn = FK01_FncEntry_PGID(m_BgKick.TargetPgId, strLockSysId, strLockPcNm, PO_ErrMsg, False)
                 If nRtn <> 0 Then
                     ' A positive result means the program is already entered on a terminal, which
                     ' strLockPcNm names. On a negative result the message from FK01_FncEntry_PGID
@@ -125,7 +125,7 @@ Partial Public Class FRM_D11_001
                     With m_BgKick
                         .Initialize()
                         .TaskType = bgKickType.KickSir_AddEdtRelay
-                        .TagerPdId = C_SIRINP_PGID
+                        .TargetPgId = C_SIRINP_PGID
                         .DoujiEditSirIdx = 0
                     End With
 
@@ -156,7 +156,7 @@ Partial Public Class FRM_D11_001
                         Exit Function
                     End If
 
-                    nRtn = FK01_FncEntry_PGID(m_BgKick.TagerPdId, strLockSysId, strLockPcNm, PO_ErrMsg, False)
+                    nRtn = FK01_FncEntry_PGID(m_BgKick.TargetPgId, strLockSysId, strLockPcNm, PO_ErrMsg, False)
                     If nRtn <> 0 Then
                         If nRtn > 0 Then
                             PO_ErrMsg = "他端末もしくは自端末で 『" & strLockPcNm & "』 が起動されているため、" & vbCrLf & _
@@ -185,7 +185,7 @@ Partial Public Class FRM_D11_001
                     With m_BgKick
                         .Initialize()
                         .TaskType = bgKickType.KickSir_AddEdtRelay
-                        .TagerPdId = C_SIRINP_PGID
+                        .TargetPgId = C_SIRINP_PGID
                         .DoujiSirIdx = 0
                     End With
 
@@ -215,7 +215,7 @@ Partial Public Class FRM_D11_001
                         Exit Function
                     End If
 
-                    nRtn = FK01_FncEntry_PGID(m_BgKick.TagerPdId, strLockSysId, strLockPcNm, PO_ErrMsg, False)
+                    nRtn = FK01_FncEntry_PGID(m_BgKick.TargetPgId, strLockSysId, strLockPcNm, PO_ErrMsg, False)
                     If nRtn <> 0 Then
                         If nRtn > 0 Then
                             PO_ErrMsg = "他端末もしくは自端末で 『" & strLockPcNm & "』 が起動されているため、" & vbCrLf & _
@@ -246,7 +246,7 @@ Partial Public Class FRM_D11_001
                     With m_BgKick
                         .Initialize()
                         .TaskType = bgKickType.KickSir_AddEdtRelay
-                        .TagerPdId = C_SIRINP_PGID
+                        .TargetPgId = C_SIRINP_PGID
                         .DoujiHtuSirIdx = -1
                     End With
 
@@ -276,7 +276,7 @@ Partial Public Class FRM_D11_001
                         Exit Function
                     End If
 
-                    nRtn = FK01_FncEntry_PGID(m_BgKick.TagerPdId, strLockSysId, strLockPcNm, PO_ErrMsg, False)
+                    nRtn = FK01_FncEntry_PGID(m_BgKick.TargetPgId, strLockSysId, strLockPcNm, PO_ErrMsg, False)
                     If nRtn <> 0 Then
                         If nRtn > 0 Then
                             PO_ErrMsg = "他端末もしくは自端末で 『" & strLockPcNm & "』 が起動されているため、" & vbCrLf & _
@@ -451,7 +451,7 @@ Partial Public Class FRM_D11_001
             If m_BgKick.IsEntryOk = True AndAlso m_BgKick.IsKickOk = False Then
                 m_BgKick.IsKickOk = False
                 m_BgKick.IsEntryOk = False
-                Call FK01_FncClear_PGID(m_BgKick.TagerPdId, strErrMsg)
+                Call FK01_FncClear_PGID(m_BgKick.TargetPgId, strErrMsg)
                 If m_BgKick.TaskType = bgKickType.KickSir_AddEdtRelay _
                 OrElse m_BgKick.TaskType = bgKickType.KickDeleteSir Then
                     ' Exit Sub still runs the Finally block, so the error is recorded there and

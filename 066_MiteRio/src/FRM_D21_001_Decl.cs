@@ -166,7 +166,7 @@ namespace MiteRio
         private struct typBgKickInfo
         {
             public bgKickType TaskType;
-            public string TagerPdId;
+            public string TargetPgId;
             public string ExeFullPath;
             public string ExeCmdLine;
             public bool IsEntryOk;
@@ -176,7 +176,7 @@ namespace MiteRio
             public void Initialize()
             {
                 TaskType = bgKickType.Empty;
-                TagerPdId = "";
+                TargetPgId = "";
                 ExeFullPath = "";
                 ExeCmdLine = "";
                 IsEntryOk = false;

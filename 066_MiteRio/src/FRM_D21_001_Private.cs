@@ -518,7 +518,7 @@ namespace MiteRio {
 
                 m_BgKick.Initialize();
                 m_BgKick.TaskType = bgKickType.KickChu;
-                m_BgKick.TagerPdId = C_MITLST_PGID;
+                m_BgKick.TargetPgId = C_MITLST_PGID;
 
                 IntPtr hWnd = this.Handle;
                 string topErrMsg = "";
@@ -545,7 +545,7 @@ namespace MiteRio {
                     // A positive return means the program is already in use somewhere else. Any
                     // nonzero return adds the text that tells the user to print later from the
                     // menu.
-                    iReturn = FK01.FK01_FncEntry_PGID(m_BgKick.TagerPdId, ref tmpItemKey, ref tmpSentKey, ref PO_ErrMsg, ref entryFl);
+                    iReturn = FK01.FK01_FncEntry_PGID(m_BgKick.TargetPgId, ref tmpItemKey, ref tmpSentKey, ref PO_ErrMsg, ref entryFl);
                     if (iReturn != 0) {
                         if (iReturn > 0) {
                             // （使用中）システムからのエラーメッセージ
@@ -667,7 +667,7 @@ namespace MiteRio {
                     {
                         m_BgKick.IsKickOk = false;
                         m_BgKick.IsEntryOk = false;
-                        FK01.FK01_FncClear_PGID(m_BgKick.TagerPdId, ref errMsg);
+                        FK01.FK01_FncClear_PGID(m_BgKick.TargetPgId, ref errMsg);
                         if (Operators.CompareString(errMsg, "", false) != 0) {
                             if (Operators.CompareString(m_BgKick.ErrMsg, "", false) != 0) {
                                 m_BgKick.ErrMsg += "\r\n\r\n";

@@ -344,7 +344,7 @@ Partial Public Class FRM_D31_001
             With m_BgKick
                 .Initialize()
                 .TaskType = bgKickType.KickNyukaLabel
-                .TagerPdId = C_NYU_LABEL_PGID
+                .TargetPgId = C_NYU_LABEL_PGID
 
                 FK01.FK01_FncToTopGamenEx(Me.Handle, "")
                 Me.Show()
@@ -364,7 +364,7 @@ Partial Public Class FRM_D31_001
                 End If
 
                 'この端末でDL**を起動することを同時実行ガードテーブルに申告
-                RET = FK01.FK01_FncEntry_PGID(.TagerPdId, strKinsiPgId, strKinsiPgNm, PO_ErrMsg, False)
+                RET = FK01.FK01_FncEntry_PGID(.TargetPgId, strKinsiPgId, strKinsiPgNm, PO_ErrMsg, False)
                 ' A positive result means another session holds this PGID and strKinsiPgNm names it. A
                 ' negative result keeps the message from the call. Both cases get the menu
                 ' guidance appended.
@@ -516,7 +516,7 @@ Partial Public Class FRM_D31_001
                 m_BgKick.IsKickOk = False
                 m_BgKick.IsEntryOk = False
 
-                FK01.FK01_FncClear_PGID(m_BgKick.TagerPdId, strErrMsg)
+                FK01.FK01_FncClear_PGID(m_BgKick.TargetPgId, strErrMsg)
 
                 If strErrMsg <> "" Then
                     'TRY内でエラーが発生した場合もエラーメッセージをBGWが上げたものに連結して1回表示する

@@ -161,7 +161,7 @@ Partial Public Class FRM_D31_001
     '-----------------------------------------------------------------------
     Private Structure typBgKickInfo
         Dim TaskType As bgKickType      ' バッググラウンドタスクの種類
-        Dim TagerPdId As String         ' 起動PG
+        Dim TargetPgId As String         ' 起動PG
         Dim ExeFullPath As String       ' ファイルフルパス
         Dim ExeCmdLine As String        ' コマンドパラメータ
         Dim IsEntryOk As Boolean        ' KICKPROのエントリは正常か？ ※PROにPssMainが含まれるか？
@@ -174,7 +174,7 @@ Partial Public Class FRM_D31_001
         ''' </summary>
         Public Sub Initialize()
             TaskType = bgKickType.Empty
-            TagerPdId = ""
+            TargetPgId = ""
             ExeFullPath = ""
             ExeCmdLine = ""
             IsEntryOk = False

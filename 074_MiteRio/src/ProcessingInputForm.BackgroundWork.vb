@@ -281,7 +281,7 @@ Partial Public Class ProcessingInputForm
             m_BgKick.Initialize()
 
             m_BgKick.TaskType = bgKickType.KickSijisyo
-            m_BgKick.TagerPdId = C_MAC_SIJISYO_PGID
+            m_BgKick.TargetPgId = C_MAC_SIJISYO_PGID
 
             FK01_FncToTopGamenEx(Me.Handle, "")
             Me.Show()
@@ -313,7 +313,7 @@ Partial Public Class ProcessingInputForm
             Dim strPgNm As String = ""
             ' The target id is registered before the launch. A positive result replaces the
             ' message, and any nonzero result adds advice to print later from the menu.
-            iRtn = FK01.FK01_FncEntry_PGID(m_BgKick.TagerPdId, strPgId, strPgNm, PO_ErrMsg, False)
+            iRtn = FK01.FK01_FncEntry_PGID(m_BgKick.TargetPgId, strPgId, strPgNm, PO_ErrMsg, False)
 
             If iRtn <> 0 Then
                 If iRtn > 0 Then
@@ -462,7 +462,7 @@ Partial Public Class ProcessingInputForm
                 '起動に失敗してない、かつ、キックに失敗したとき↓
                 m_BgKick.IsKickOk = False
                 m_BgKick.IsEntryOk = False
-                FK01.FK01_FncClear_PGID(m_BgKick.TagerPdId, strErrMsg)
+                FK01.FK01_FncClear_PGID(m_BgKick.TargetPgId, strErrMsg)
 
                 If strErrMsg <> "" Then
                     If m_BgKick.ErrMsg <> "" Then

@@ -514,7 +514,7 @@ Partial Public Class ProcessingInputForm
         Dim TaskType As bgKickType
 
         ''' <summary>起動対象プロセスIDの頭文字</summary>
-        Dim TagerPdId As String
+        Dim TargetPgId As String
         ''' <summary>起動実体(フルPATH)</summary>
         Dim ExeFullPath As String
         ''' <summary>起動コマンドライン</summary>
@@ -530,7 +530,7 @@ Partial Public Class ProcessingInputForm
         '<summary>Struct初期化処理</summary>
         Sub Initialize()
             Me.TaskType = bgKickType.Empty
-            Me.TagerPdId = ""
+            Me.TargetPgId = ""
             Me.ExeFullPath = ""
             Me.ExeCmdLine = ""
             Me.IsEntryOk = False
