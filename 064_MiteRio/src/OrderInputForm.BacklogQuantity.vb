@@ -357,7 +357,7 @@ Partial Public Class OrderInputForm
                     ByVal PI_HinCd As String, _
                     ByRef PO_HinNm1 As String, _
                     ByRef PO_JigyouCd As String, _
-                    ByRef PO_JiryouRm As String, _
+                    ByRef PO_JigyouRm As String, _
                     ByRef PO_ErrMsg As String) As Integer
 
         ' Returns 0 when the lookup succeeds and 15 when ExecuteAdapter reports Inv, leaving
@@ -371,7 +371,7 @@ Partial Public Class OrderInputForm
                 PO_ErrMsg = ""
                 PO_HinNm1 = ""
                 PO_JigyouCd = ""
-                PO_JiryouRm = ""
+                PO_JigyouRm = ""
 
                 PI_HinCd = Trim(PI_HinCd)
 
@@ -410,7 +410,7 @@ Partial Public Class OrderInputForm
                 With ds.Tables.Item(0).Rows(0)
                     PO_HinNm1 = CType(.Item("HIN_NM"), String).Trim
                     PO_JigyouCd = CType(.Item("JIGYOU_CD"), String).Trim
-                    PO_JiryouRm = CType(.Item("JIGYOU_RM"), String).Trim
+                    PO_JigyouRm = CType(.Item("JIGYOU_RM"), String).Trim
 
                 End With
 

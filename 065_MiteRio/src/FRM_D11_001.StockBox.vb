@@ -434,7 +434,7 @@ Partial Public Class FRM_D11_001
     Private Function Read_M52_HIN(ByVal PI_HinCd As String, _
                                     ByRef PO_HinNm1 As String, _
                                     ByRef PO_JigyouCd As String, _
-                                    ByRef PO_JiryouRm As String, _
+                                    ByRef PO_JigyouRm As String, _
                                     ByRef PO_ErrMsg As String _
                                     ) As Integer
 
@@ -452,7 +452,7 @@ Partial Public Class FRM_D11_001
             PO_ErrMsg = ""
             PO_HinNm1 = ""
             PO_JigyouCd = ""
-            PO_JiryouRm = ""
+            PO_JigyouRm = ""
 
             PI_HinCd = Trim(PI_HinCd)
 
@@ -500,7 +500,7 @@ Partial Public Class FRM_D11_001
             ' A null HIN_NM or JIGYOU_CD makes CStr throw, which ends in the -255 path.
             PO_HinNm1 = CStr(r.Item("HIN_NM")).Trim()
             PO_JigyouCd = CStr(r.Item("JIGYOU_CD")).Trim()
-            PO_JiryouRm = CStr(r.Item("JIGYOU_RM")).Trim()
+            PO_JigyouRm = CStr(r.Item("JIGYOU_RM")).Trim()
 
             r = Nothing
 

@@ -555,7 +555,7 @@ namespace MiteRio
         /// company. Returns 0 on success, 15 when the adapter reports Inv, and -255 on any other
         /// failure with PO_ErrMsg set.
         /// </summary>
-        private int Read_M52_HIN(string PI_HinCd, ref string PO_HinNm1, ref string PO_JigyouCd, ref string PO_JiryouRm, ref string PO_ErrMsg)
+        private int Read_M52_HIN(string PI_HinCd, ref string PO_HinNm1, ref string PO_JigyouCd, ref string PO_JigyouRm, ref string PO_ErrMsg)
         {
             var functionReturnValue = -255;
             Com01Def.Com01Err ret;
@@ -566,7 +566,7 @@ namespace MiteRio
                 PO_ErrMsg = "";
                 PO_HinNm1 = "";
                 PO_JigyouCd = "";
-                PO_JiryouRm = "";
+                PO_JigyouRm = "";
                 PI_HinCd = Strings.Trim(PI_HinCd);
                 SQLStr = "";
                 SQLStr += "SELECT ";
@@ -604,7 +604,7 @@ namespace MiteRio
                 DataRow dr = UPd_Ds.Tables[0].Rows[0];
                 PO_HinNm1 = Conversions.ToString(dr["HIN_NM"]).Trim();
                 PO_JigyouCd = Conversions.ToString(dr["JIGYOU_CD"]).Trim();
-                PO_JiryouRm = Conversions.ToString(dr["JIGYOU_RM"]).Trim();
+                PO_JigyouRm = Conversions.ToString(dr["JIGYOU_RM"]).Trim();
                 dr = null;
                 functionReturnValue = 0;
             }

@@ -226,7 +226,7 @@ Partial Public Class FRM_D31_001
     Private Function Read_M52_HIN(ByVal PI_HinCd As String, _
                                   ByRef PO_HinNm1 As String, _
                                   ByRef PO_JigyouCd As String, _
-                                  ByRef PO_JiryouRm As String, _
+                                  ByRef PO_JigyouRm As String, _
                                   ByRef PO_ErrMsg As String) As Integer
 
         ' Returns 0 when found and 15 for Inv. Every other result and any exception returns -255.
@@ -243,7 +243,7 @@ Partial Public Class FRM_D31_001
             PO_ErrMsg = ""
             PO_HinNm1 = ""
             PO_JigyouCd = ""
-            PO_JiryouRm = ""
+            PO_JigyouRm = ""
 
             PI_HinCd = Trim(PI_HinCd)
 
@@ -273,7 +273,7 @@ Partial Public Class FRM_D31_001
                     ' catch returns -255 with the message.
                     PO_HinNm1 = CStr(r.Item("HIN_NM")).Trim
                     PO_JigyouCd = CStr(r.Item("JIGYOU_CD")).Trim
-                    PO_JiryouRm = CStr(r.Item("JIGYOU_RM")).Trim
+                    PO_JigyouRm = CStr(r.Item("JIGYOU_RM")).Trim
 
                     r = Nothing
 
