@@ -476,7 +476,7 @@ Public Class FRM_FK18_URI
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub chkAllSirsk_CheckedChanged(sender As Object, e As EventArgs) Handles chkAllToksk.CheckedChanged
+    Private Sub chkAllToksk_CheckedChanged(sender As Object, e As EventArgs) Handles chkAllToksk.CheckedChanged
         ' The customer code and name are hidden while all customers are searched, since the
         ' customer no longer limits the result.
         With chkAllToksk

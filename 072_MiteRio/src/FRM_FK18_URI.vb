@@ -500,7 +500,7 @@ Public Class FRM_FK18_URI
     ''' <param name="sender">呼び出し元のオブジェクト</param>
     ''' <param name="e">イベントパラメータ</param>
     ''' <remarks></remarks>
-    Private Sub chkAllSirsk_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkAllToksk.CheckedChanged
+    Private Sub chkAllToksk_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkAllToksk.CheckedChanged
         With chkAllToksk
             ' Hidden labels mean the customer filter is off. The three SQL builders drop the
             ' TOKSK_CD condition while this box is checked.
