@@ -154,7 +154,7 @@ namespace MiteRio
             string WW_URI_HINSITU = "";
 
             //掛率汎用テーブル出所
-            FK08.FK08GetUriTnk_SorceTable SorceTable = FK08.FK08GetUriTnk_SorceTable.None;
+            FK08.FK08GetUriTnk_SourceTable SourceTable = FK08.FK08GetUriTnk_SourceTable.None;
 
             try
             {
@@ -210,7 +210,7 @@ namespace MiteRio
                                      WW_SURYO,
                                      WW_JURYO,
                                      WW_CutKbn,
-                                     ref WW_TANKA, ref SorceTable, FKDef.genmKakerituYouhi.Need);
+                                     ref WW_TANKA, ref SourceTable, FKDef.genmKakerituYouhi.Need);
 
                     // The sign of the looked-up price is discarded and replaced by the slip type's
                     // sign. For example, 1200 or -1200 with a sign of -1 both become -1200, and
@@ -352,7 +352,7 @@ namespace MiteRio
             string WW_URI_HINSITU = "";
 
             //掛率汎用テーブル出所
-            FK08.FK08GetUriTnk_SorceTable SorceTable = FK08.FK08GetUriTnk_SorceTable.None;
+            FK08.FK08GetUriTnk_SourceTable SourceTable = FK08.FK08GetUriTnk_SourceTable.None;
 
             try
             {
@@ -395,7 +395,7 @@ namespace MiteRio
                                      WW_SURYO,
                                      WW_JURYO,
                                      WW_CutKbn,
-                                     ref WW_TANKA, ref SorceTable, FKDef.genmKakerituYouhi.Need);
+                                     ref WW_TANKA, ref SourceTable, FKDef.genmKakerituYouhi.Need);
 
                     // The sign handling matches SpdInput_On_CutKbn: the absolute price times the
                     // slip type's sign.

@@ -212,9 +212,9 @@ namespace MiteRio {
             //-----------------------------------------
             if ((int)FK01.gunyTOKHIN_TANKA_KBN >= 2 && Operators.CompareString(L_Denku, "C10", false) == 0 && Operators.CompareString(L_Sinsyu, "", false) != 0) {
                 decimal L_DdDoka_Kounyu = 0m;
-                FK08.FK08GetUriTnk_SorceTable Sce = FK08.FK08GetUriTnk_SorceTable.None;
+                FK08.FK08GetUriTnk_SourceTable Sce = FK08.FK08GetUriTnk_SourceTable.None;
                 int Rtn = FK08.GetUriTnk(m_FK08UriTnkArg, txtNounyuCd.Text, L_Sinsyu, L_GenryouUnitPrc, L_JurKeiUnitPrc, L_Janryo, L_TankaKyodou_Kbn, L_JkTanka_Kbn, L_GhTanka_Kbn, txtDenYmd.Text.Trim(), L_Taniryo, L_Tanjuryo, L_CutTnk_Kbn, ref L_DdDoka_Kounyu, ref Sce, FKDef.genmKakerituYouhi.Need);
-                if (Rtn == 0 && Sce == FK08.FK08GetUriTnk_SorceTable.SurTnk && L_DdDoka_Kounyu != L_Tanka) {
+                if (Rtn == 0 && Sce == FK08.FK08GetUriTnk_SourceTable.SurTnk && L_DdDoka_Kounyu != L_Tanka) {
                     L_Tanka = L_DdDoka_Kounyu;
                     if (m_Target.TAX_PROC_FL == FKDef.genmTaxProcFl.DenUti) {
                         AutoCalc_TankaUti(L_Tanka, L_ZeiRitu, m_Toksk.KNG_HSU_FL, ref L_Tanka);
@@ -418,9 +418,9 @@ namespace MiteRio {
             //-----------------------------------------
             if ((int)FK01.gunyTOKHIN_TANKA_KBN >= 2 && Operators.CompareString(L_Denku, "C10", false) == 0 && Operators.CompareString(L_Sin, "", false) != 0) {
                 decimal L_DdDoka_Kounyu = 0m;
-                FK08.FK08GetUriTnk_SorceTable Sce = FK08.FK08GetUriTnk_SorceTable.None;
+                FK08.FK08GetUriTnk_SourceTable Sce = FK08.FK08GetUriTnk_SourceTable.None;
                 int Rtn = FK08.GetUriTnk(m_FK08UriTnkArg, txtNounyuCd.Text, L_Sin, L_GenkaUnitPrc, L_JurKeiUnitPrc, L_Janryo, L_KyouDouTanka_Kbn, L_JkTanka_Kbn, L_GhTanka_Kbn, txtDenYmd.Text.Trim(), L_Taniryo, L_Tanjuryo, L_CutTnk_Kbn, ref L_DdDoka_Kounyu, ref Sce, FKDef.genmKakerituYouhi.Need);
-                if (Rtn == 0 && Sce == FK08.FK08GetUriTnk_SorceTable.SurTnk && L_DdDoka_Kounyu != L_Tanka) {
+                if (Rtn == 0 && Sce == FK08.FK08GetUriTnk_SourceTable.SurTnk && L_DdDoka_Kounyu != L_Tanka) {
                     L_Tanka = L_DdDoka_Kounyu;
                     if (m_Target.TAX_PROC_FL == FKDef.genmTaxProcFl.DenUti) {
                         AutoCalc_TankaUti(L_Tanka, L_ZeiRitu, m_Toksk.KNG_HSU_FL, ref L_Tanka);

@@ -284,7 +284,7 @@ Partial Public Class OrderInputForm
                                                                       , WW_Jur _
                                                                       , WW_cutTnkKbn _
                                                                       , WW_UriTnk _
-                                                                      , FK08.FK08GetUriTnk_SorceTable.None _
+                                                                      , FK08.FK08GetUriTnk_SourceTable.None _
                                                                       , PI_HinStruct.KAKERITU_YOUHI)
 
                     '入力された単価がマイナス値の場合、補正処理の為（元に戻す）

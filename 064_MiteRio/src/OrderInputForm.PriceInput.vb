@@ -70,7 +70,7 @@ Partial Public Class OrderInputForm
                                 , decIreISuu _
                                 , lngCutTnkKbn _
                                 , decTanka _
-                                , FK08.FK08GetUriTnk_SorceTable.None _
+                                , FK08.FK08GetUriTnk_SourceTable.None _
                                 , FKDef.genmKakerituYouhi.Need)
                     '伝区の単価符号を乗じる
                     decTanka = Math.Abs(decTanka) * m_DenkuJyu(intDenkuIdx).TANKA_FUGO

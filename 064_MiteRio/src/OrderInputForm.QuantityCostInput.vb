@@ -83,7 +83,7 @@ Partial Public Class OrderInputForm
                 '得意先品番で単価設定が見つかった場合は、画面上の単価を更新する
                 '該当する単価が見つからなかった場合は更新なし
                 Dim TekiTanka As Decimal
-                Dim KariTankaKbn As FK08.FK08GetUriTnk_SorceTable
+                Dim KariTankaKbn As FK08.FK08GetUriTnk_SourceTable
 
                 ' Only slip types 410 and 420 take the lookup. Every other slip type keeps the
                 ' grid price.
@@ -92,7 +92,7 @@ Partial Public Class OrderInputForm
                     ' unchanged.
                     If (TOKHIN_CD <> "") Then
                         TekiTanka = 0
-                        KariTankaKbn = FK08.FK08GetUriTnk_SorceTable.None
+                        KariTankaKbn = FK08.FK08GetUriTnk_SourceTable.None
 
                         ' The price is taken only when the call returns 0 and reports SurTnk as
                         ' its source. Any other outcome leaves TANKA as it was in the grid.
@@ -102,7 +102,7 @@ Partial Public Class OrderInputForm
                                      txtDenYmd.Text.Trim, SURYO, SURYO_HASU_SYOSAI,
                                      CUT_TNK_KBN, TekiTanka, KariTankaKbn, FKDef.genmKakerituYouhi.Need) = 0 Then
                             'ソースが得意先品番単価の場合
-                            If KariTankaKbn = FK08.FK08GetUriTnk_SorceTable.SurTnk Then
+                            If KariTankaKbn = FK08.FK08GetUriTnk_SourceTable.SurTnk Then
                                 'かつ、単価に更新があった場合に再設定(不等価判定)
                                 If TekiTanka <> TANKA Then
                                     TANKA = TekiTanka
@@ -509,7 +509,7 @@ Partial Public Class OrderInputForm
                           L_B_KAKER_L, L_B_KAKER_M, L_B_KAKER_S,
                           TANKA_KBN, CHUSI_NO, CHUSI_EDA_NO,
                           txtDenYmd.Text.Trim, SURYO, SURYO_HASU_SYOSAI,
-                          CUT_TNK_KBN, TANKA, FK08.FK08GetUriTnk_SorceTable.None, FKDef.genmKakerituYouhi.Need)
+                          CUT_TNK_KBN, TANKA, FK08.FK08GetUriTnk_SourceTable.None, FKDef.genmKakerituYouhi.Need)
 
                 ' The looked-up price is given the slip-type sign the same way as cost price: take
                 ' the absolute value, then multiply by TANKA_FUGO. The tax-inclusive step below

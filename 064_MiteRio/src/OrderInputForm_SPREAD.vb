@@ -106,9 +106,9 @@ Partial Public Class OrderInputForm
             ' The price master is consulted only for slip codes "410" and "420". The lookup's
             ' return value is not checked here.
             If WW_DenkuCD = "410" OrElse WW_DenkuCD = "420" Then
-                Dim fk08SorceTable As FK08.FK08GetUriTnk_SorceTable = FK08.FK08GetUriTnk_SorceTable.None
+                Dim fk08SourceTable As FK08.FK08GetUriTnk_SourceTable = FK08.FK08GetUriTnk_SourceTable.None
 
-                FK08.GetUriTnk(m_FK08UriTnkArg, txtNounyuCd.Text, WW_BIN_CD, W_HEAT_NO, WW_KIZAI_CD, W_KEIJYOSU, WW_KEIJYOU_HOHOU, WW_TAN_ONOFF, WW_URITAN_ONOFF, txtDenYmd.Text.Trim, W_DAN_U_JYUR, W_URIAGE_KIN, WW_CUT_TNK_KBN, WW_UriKin, fk08SorceTable, genmKakerituYouhi.Need)
+                FK08.GetUriTnk(m_FK08UriTnkArg, txtNounyuCd.Text, WW_BIN_CD, W_HEAT_NO, WW_KIZAI_CD, W_KEIJYOSU, WW_KEIJYOU_HOHOU, WW_TAN_ONOFF, WW_URITAN_ONOFF, txtDenYmd.Text.Trim, W_DAN_U_JYUR, W_URIAGE_KIN, WW_CUT_TNK_KBN, WW_UriKin, fk08SourceTable, genmKakerituYouhi.Need)
                 ' When TAX_PROC_FL is DenUti, the looked-up price is treated as tax-inclusive and
                 ' replaced by the result, rounded by the customer's KNG_HSU_FL.
                 If m_Target.TAX_PROC_FL = genmTaxProcFl.DenUti Then
@@ -313,15 +313,15 @@ Partial Public Class OrderInputForm
                     ' An empty bin code skips the lookup, so the row keeps its current price.
                     If WW_BIN_CD <> "" Then
                         Dim WW_UriTanka As Decimal = 0
-                        Dim fk08SorceTable As FK08.FK08GetUriTnk_SorceTable = FK08.FK08GetUriTnk_SorceTable.None
+                        Dim fk08SourceTable As FK08.FK08GetUriTnk_SourceTable = FK08.FK08GetUriTnk_SourceTable.None
                         ' Only a zero return is acted on. Any other return leaves the price
                         ' untouched.
                         If FK08.GetUriTnk(m_FK08UriTnkArg, txtNounyuCd.Text, WW_BIN_CD, W_HEAT_NO, WW_KIZAI_CD, W_KEIJYOSU,
                                           WW_KEIJYOU_HOHOU, WW_TanUmu, WW_UriTanUmu, txtDenYmd.Text.Trim,
-                                          WW_SIYO_INSU, WW_TEKI_JYURYOU, W_CUT_TNK_KBN, WW_UriTanka, fk08SorceTable, genmKakerituYouhi.Need) = 0 Then
+                                          WW_SIYO_INSU, WW_TEKI_JYURYOU, W_CUT_TNK_KBN, WW_UriTanka, fk08SourceTable, genmKakerituYouhi.Need) = 0 Then
                             ' Only a price from the SurTnk source that differs from Fld(34)
                             ' replaces it. Any other result keeps the price already on the row.
-                            If fk08SorceTable = FK08.FK08GetUriTnk_SorceTable.SurTnk AndAlso Not (WW_UriTanka = WW_URIAGE_TANKA) Then
+                            If fk08SourceTable = FK08.FK08GetUriTnk_SourceTable.SurTnk AndAlso Not (WW_UriTanka = WW_URIAGE_TANKA) Then
                                 WW_URIAGE_TANKA = WW_UriTanka
                                 If m_Target.TAX_PROC_FL = genmTaxProcFl.DenUti Then
                                     '売上単価を税込単価として単価(売上)を計算

@@ -644,7 +644,7 @@ Public Module UnitPriceCalculator
     ''' <summary>
     ''' Where GetUriTnk found the price. None also covers M59, M57 and the case of no price at all.
     ''' </summary>
-    Public Enum FK08GetUriTnk_SorceTable
+    Public Enum FK08GetUriTnk_SourceTable
 
         None
 
@@ -679,7 +679,7 @@ Public Module UnitPriceCalculator
     Public Function GetUriTnk(PI_UriTnkArg As gtypFK08UriTnkArg, PI_NounyuCd As String, PI_HinCd As String,
                             PI_Sunpou1 As Decimal, PI_Sunpou2 As Decimal, PI_Sunpou4 As Decimal, PI_TankaKbn As String, PI_KousyuCd As String, PI_KeijouCd As String,
                             PI_DenYmd As String, PI_UriSur As Decimal, PI_UriJur As Decimal,
-                            PI_CutKbn As FKDef.genmCutTnkKbn, ByRef PO_UriTnk As Decimal, ByRef PO_SourceTable As FK08GetUriTnk_SorceTable,
+                            PI_CutKbn As FKDef.genmCutTnkKbn, ByRef PO_UriTnk As Decimal, ByRef PO_SourceTable As FK08GetUriTnk_SourceTable,
                             Optional PI_KakerituYouhi As FKDef.genmKakerituYouhi = FKDef.genmKakerituYouhi.Need) As Integer
 
         ' Looks up the sales price in a fixed order and stops at the first source that yields one.
@@ -717,7 +717,7 @@ Public Module UnitPriceCalculator
             PO_UriTnk = 0
             ' The source stays None when the price comes from M59 or M57. It also stays None when
             ' no master yields a price.
-            PO_SourceTable = FK08GetUriTnk_SorceTable.None
+            PO_SourceTable = FK08GetUriTnk_SourceTable.None
 
             If IsNothing(PI_KakerituYouhi) = True Then
 
@@ -770,7 +770,7 @@ Public Module UnitPriceCalculator
                             If LW_mstT_N_Hin_Sur.END_TNK_NUKI <> 0 Then
 
                                 LW_AtoDecimal = LW_mstT_N_Hin_Sur.END_TNK_NUKI
-                                PO_SourceTable = FK08GetUriTnk_SorceTable.SurTnk
+                                PO_SourceTable = FK08GetUriTnk_SourceTable.SurTnk
                                 LW_TokHinTnkSet = True
                             End If
                         ElseIf LW_ret <> 15 Then
@@ -800,7 +800,7 @@ Public Module UnitPriceCalculator
                             If LW_mstT_N_Hin_Sur.END_TNK_NUKI <> 0 Then
 
                                 LW_AtoDecimal = LW_mstT_N_Hin_Sur.END_TNK_NUKI
-                                PO_SourceTable = FK08GetUriTnk_SorceTable.SurTnk
+                                PO_SourceTable = FK08GetUriTnk_SourceTable.SurTnk
                                 LW_TokHinTnkSet = True
 
                             End If
@@ -835,7 +835,7 @@ Public Module UnitPriceCalculator
                             ElseIf LW_mstTokhin.M54_KAKE_RATE = 0 Then
 
                                 LW_AtoDecimal = LW_mstTokhin.TRK_TNK_NUKI
-                                PO_SourceTable = FK08GetUriTnk_SorceTable.TokHinTnk
+                                PO_SourceTable = FK08GetUriTnk_SourceTable.TokHinTnk
                                 LW_TokHinTnkSet = True
 
                             Else 'かけ率の単価がある場合
@@ -852,7 +852,7 @@ Public Module UnitPriceCalculator
                             ' In last-price mode a non-zero end price from M54 wins over both its
                             ' registered price and its rate.
                             LW_AtoDecimal = LW_mstTokhin.END_TNK_NUKI
-                            PO_SourceTable = FK08GetUriTnk_SorceTable.TokHinTnk
+                            PO_SourceTable = FK08GetUriTnk_SourceTable.TokHinTnk
                             LW_TokHinTnkSet = True
 
                         End If
@@ -885,7 +885,7 @@ Public Module UnitPriceCalculator
                             If LW_mstT_N_Hin_Sur.TRK_TNK_NUKI <> 0 Then
 
                                 LW_AtoDecimal = LW_mstT_N_Hin_Sur.TRK_TNK_NUKI
-                                PO_SourceTable = FK08GetUriTnk_SorceTable.SurTnk
+                                PO_SourceTable = FK08GetUriTnk_SourceTable.SurTnk
                                 LW_TokHinTnkSet = True
 
                             End If
@@ -911,7 +911,7 @@ Public Module UnitPriceCalculator
                             If LW_mstT_N_Hin_Sur.TRK_TNK_NUKI <> 0 Then
 
                                 LW_AtoDecimal = LW_mstT_N_Hin_Sur.TRK_TNK_NUKI
-                                PO_SourceTable = FK08GetUriTnk_SorceTable.SurTnk
+                                PO_SourceTable = FK08GetUriTnk_SourceTable.SurTnk
                                 LW_TokHinTnkSet = True
 
                             End If
@@ -944,7 +944,7 @@ Public Module UnitPriceCalculator
                             If LW_mstTokhin.M54_KAKE_RATE = 0 Then
 
                                 LW_AtoDecimal = LW_mstTokhin.TRK_TNK_NUKI
-                                PO_SourceTable = FK08GetUriTnk_SorceTable.TokHinTnk
+                                PO_SourceTable = FK08GetUriTnk_SourceTable.TokHinTnk
                                 LW_TokHinTnkSet = True
 
                             Else
@@ -1141,7 +1141,7 @@ Public Module UnitPriceCalculator
 
                             ' A price kind not listed above leaves the price at 0 while the source
                             ' still reads Hin.
-                            PO_SourceTable = FK08GetUriTnk_SorceTable.Hin
+                            PO_SourceTable = FK08GetUriTnk_SourceTable.Hin
                             LW_TokHinTnkSet = True
 
                         ' Every kind other than "K" takes the count-based prices.
@@ -1223,7 +1223,7 @@ Public Module UnitPriceCalculator
 
                             End Select
 
-                            PO_SourceTable = FK08GetUriTnk_SorceTable.Hin
+                            PO_SourceTable = FK08GetUriTnk_SourceTable.Hin
                             LW_TokHinTnkSet = True
 
                     End Select

@@ -234,7 +234,7 @@ Partial Public Class FRM_D11_001
                         SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu, WW_UTank)
 
                         '入力単価（出荷単価）の時価単価がマスタに無かった場合の処理
-                        Call FK08.GetUriTnk(m_FK08UriTnkArg, txtNounyuCd.Text, PI_HinStruct.HIN_CD, PI_HinStruct.SUNPOU_1, PI_HinStruct.SUNPOU_2, PI_HinStruct.SUNPOU_4, PI_HinStruct.TANKA_KBN, PI_HinStruct.KOUSYU_CD, PI_HinStruct.KEIJOU_CD, txtDenYmd.Text.Trim, WW_SuVal, WW_Jur, WW_CutKbn, WW_KTank, FK08.FK08GetUriTnk_SorceTable.None, PI_HinStruct.KAKERITU_YOUHI)
+                        Call FK08.GetUriTnk(m_FK08UriTnkArg, txtNounyuCd.Text, PI_HinStruct.HIN_CD, PI_HinStruct.SUNPOU_1, PI_HinStruct.SUNPOU_2, PI_HinStruct.SUNPOU_4, PI_HinStruct.TANKA_KBN, PI_HinStruct.KOUSYU_CD, PI_HinStruct.KEIJOU_CD, txtDenYmd.Text.Trim, WW_SuVal, WW_Jur, WW_CutKbn, WW_KTank, FK08.FK08GetUriTnk_SourceTable.None, PI_HinStruct.KAKERITU_YOUHI)
 
                         ' The price from the sale price lookup gets the same tax-inclusive
                         ' conversion as the cost prices, before its sign is set.

@@ -132,7 +132,7 @@ Partial Public Class FRM_D11_001
                     ' False, the lookup, the tax conversion and the sign adjustment are all
                     ' skipped, and that cell value is used unchanged for the amount.
                     Call FK08.GetUriTnk(m_FK08UriTnkArg, txtNounyuCd.Text, WW_Tkn, WW_TnkKey1, WW_TnkKey2, WW_TnkKey3, WW_TnkKbn, WW_TANKA_FLAG, WW_KIN_FLAG, txtDenYmd.Text.Trim, WW_Kei, WW_SuryNa, WW_CutTnkKbn,
-                                             WW_Tanka, FK08.FK08GetUriTnk_SorceTable.None, FKDef.genmKakerituYouhi.Need)
+                                             WW_Tanka, FK08.FK08GetUriTnk_SourceTable.None, FKDef.genmKakerituYouhi.Need)
                     '単価を自動計算（内税→外税）
                     If m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.DenUti Then
                         ' Input and output are the same variable, so the tax-inclusive conversion
@@ -319,7 +319,7 @@ Partial Public Class FRM_D11_001
                 If PI_GetTanka = True Then
                     '単価計算
                     Call FK08.GetUriTnk(m_FK08UriTnkArg, txtNounyuCd.Text, WW_Tkn, WW_TnkKey1, WW_TnkKey2, WW_TnkKey3, WW_TnkKbn, WW_TANKA_FLAG, WW_KIN_FLAG, txtDenYmd.Text.Trim, WW_Kei, WW_SuryNa, WW_CutTnkKbn,
-                                     WW_Tanka, FK08.FK08GetUriTnk_SorceTable.None, FKDef.genmKakerituYouhi.Need)
+                                     WW_Tanka, FK08.FK08GetUriTnk_SourceTable.None, FKDef.genmKakerituYouhi.Need)
                     '単価を自動計算（内税→外税）
                     If m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.DenUti Then
                         Call AutoCalc_TankaUti(WW_Tanka, WW_Zeirit, m_Toksk.KNG_HSU_FL, WW_Tanka)                         '単価の自動計算（内税の場合は、外税を再計算する）

@@ -187,7 +187,7 @@ Partial Public Class FRM_D11_001
             If sDENKU_CD = "510" OrElse sDENKU_CD = "520" _
                 OrElse sDENKU_CD = "511" OrElse sDENKU_CD = "521" Then
                 '売上単価
-                Dim emSrc As FK08.FK08GetUriTnk_SorceTable = FK08.FK08GetUriTnk_SorceTable.None
+                Dim emSrc As FK08.FK08GetUriTnk_SourceTable = FK08.FK08GetUriTnk_SourceTable.None
                 ' The return value and emSrc are not checked here, unlike in SpdInput_On_Insu, so
                 ' nTANKA is taken as GetUriTnk leaves it.
                 Call FK08.GetUriTnk(m_FK08UriTnkArg, txtNounyuCd.Text, sHIN_CD, nSURYO_1, nSURYO_2, nTANI_IRISU _
@@ -505,14 +505,14 @@ Partial Public Class FRM_D11_001
                         Dim nUriTnkRep As Decimal
                         nUriTnkRep = CDec(0)
 
-                        Dim emSrc As FK08.FK08GetUriTnk_SorceTable = FK08.FK08GetUriTnk_SorceTable.None
+                        Dim emSrc As FK08.FK08GetUriTnk_SourceTable = FK08.FK08GetUriTnk_SourceTable.None
                         ' The price is replaced only when the lookup returns 0, the price came
                         ' from the SurTnk source, and it differs from the current price. It is
                         ' priced on the weight just recalculated.
                         If FK08.GetUriTnk(m_FK08UriTnkArg, txtNounyuCd.Text, sHinCd, dGenkanSuryo, decGensanTani _
                                                 , dIrisu, sIrisuKbn, sDENKU_CD1, sDENKU_CD2 _
                                                 , txtDenYmd.Text.Trim, dSuryo, dJyuryo, emCutTnkKbn, nUriTnkRep, emSrc, FKDef.genmKakerituYouhi.Need) = 0 _
-                            AndAlso emSrc = FK08.FK08GetUriTnk_SorceTable.SurTnk _
+                            AndAlso emSrc = FK08.FK08GetUriTnk_SourceTable.SurTnk _
                             AndAlso nUriTnkRep <> dTanka Then
 
                             dTanka = nUriTnkRep

@@ -125,7 +125,7 @@ Partial Public Class FRM_D11_001
                             Dim WW_SpTanka As Decimal = 0
                             ' WW_Idx starts as None, so the price is replaced only if the lookup
                             ' reports the SurTnk source.
-                            Dim WW_Idx As FK08.FK08GetUriTnk_SorceTable = FK08.FK08GetUriTnk_SorceTable.None
+                            Dim WW_Idx As FK08.FK08GetUriTnk_SourceTable = FK08.FK08GetUriTnk_SourceTable.None
 
                             '単価検索
                             If FK08.GetUriTnk(m_FK08UriTnkArg, _
@@ -145,7 +145,7 @@ Partial Public Class FRM_D11_001
                                                WW_Idx, _
                                                FKDef.genmKakerituYouhi.Need) = 0 Then
 
-                                If WW_Idx = FK08.FK08GetUriTnk_SorceTable.SurTnk Then
+                                If WW_Idx = FK08.FK08GetUriTnk_SourceTable.SurTnk Then
                                     ' The cell is rewritten only when the found price differs,
                                     ' which avoids a needless write.
                                     If WW_SpTanka <> WW_TANKA Then '単価の変更があった場合

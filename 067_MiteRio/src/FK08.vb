@@ -296,7 +296,7 @@ Public Module FK08
     ''' <summary>
     ''' None remains when the price came from M59, M57/M58 or a missing product.
     ''' </summary>
-    Public Enum FK08GetUriTnk_SorceTable
+    Public Enum FK08GetUriTnk_SourceTable
         None = 0
         Hin
         TokHinTnk
@@ -434,7 +434,7 @@ Public Module FK08
                                      ByVal PI_UriJur As Decimal, _
                                      ByVal PI_CutKbn As genmCutTnkKbn, _
                                      ByRef PO_UriTnk As Decimal, _
-                                     ByRef PO_SourceTable As FK08GetUriTnk_SorceTable, _
+                                     ByRef PO_SourceTable As FK08GetUriTnk_SourceTable, _
                                      Optional ByVal PI_KakerituYouhi As genmKakerituYouhi = genmKakerituYouhi.Need) As Integer
 
 
@@ -461,7 +461,7 @@ Public Module FK08
             ' These resets are what a failure returns. PO_SourceTable stays None when the price
             ' comes from M59, M57/M58 or a missing product, since those branches never set it.
             PO_UriTnk = 0.0
-            PO_SourceTable = FK08GetUriTnk_SorceTable.None
+            PO_SourceTable = FK08GetUriTnk_SourceTable.None
 
             If IsNothing(PI_KakerituYouhi) = True Then
 
@@ -507,7 +507,7 @@ Public Module FK08
                                 ' a TRK price.
                                 If wM56.END_TNK_NUKI <> 0.0 Then
                                     wM59_TNK = wM56.END_TNK_NUKI
-                                    PO_SourceTable = FK08GetUriTnk_SorceTable.SurTnk
+                                    PO_SourceTable = FK08GetUriTnk_SourceTable.SurTnk
                                     wIsGetTnk = True
                                 End If
                             Case 15 '該当なし
@@ -532,7 +532,7 @@ Public Module FK08
                             Case 0 '正常
                                 If wM56.END_TNK_NUKI <> 0.0 Then
                                     wM59_TNK = wM56.END_TNK_NUKI
-                                    PO_SourceTable = FK08GetUriTnk_SorceTable.SurTnk
+                                    PO_SourceTable = FK08GetUriTnk_SourceTable.SurTnk
                                     wIsGetTnk = True
                                 End If
                             Case 15 '該当なし
@@ -566,7 +566,7 @@ Public Module FK08
                                     ' and the rate is applied later to the product master price.
                                     If wM54.M54_KAKE_RATE = 0 Then
                                         wM59_TNK = wM54.TRK_TNK_NUKI
-                                        PO_SourceTable = FK08GetUriTnk_SorceTable.TokHinTnk
+                                        PO_SourceTable = FK08GetUriTnk_SourceTable.TokHinTnk
                                         wIsGetTnk = True
                                     Else
                                         wM54KakeRate = wM54.M54_KAKE_RATE
@@ -574,7 +574,7 @@ Public Module FK08
                                 End If
                             Else
                                 wM59_TNK = wM54.END_TNK_NUKI
-                                PO_SourceTable = FK08GetUriTnk_SorceTable.TokHinTnk
+                                PO_SourceTable = FK08GetUriTnk_SourceTable.TokHinTnk
                                 wIsGetTnk = True
 
                             End If
@@ -602,7 +602,7 @@ Public Module FK08
                                 ' is ignored.
                                 If wM56.TRK_TNK_NUKI <> 0.0 Then
                                     wM59_TNK = wM56.TRK_TNK_NUKI
-                                    PO_SourceTable = FK08GetUriTnk_SorceTable.SurTnk
+                                    PO_SourceTable = FK08GetUriTnk_SourceTable.SurTnk
                                     wIsGetTnk = True
                                 End If
                             Case 15 '該当なし
@@ -622,7 +622,7 @@ Public Module FK08
                             Case 0 '正常
                                 If wM56.TRK_TNK_NUKI <> 0.0 Then
                                     wM59_TNK = wM56.TRK_TNK_NUKI
-                                    PO_SourceTable = FK08GetUriTnk_SorceTable.SurTnk
+                                    PO_SourceTable = FK08GetUriTnk_SourceTable.SurTnk
                                     wIsGetTnk = True
                                 End If
                             Case 15 '該当なし
@@ -649,7 +649,7 @@ Public Module FK08
                             Else
                                 If wM54.M54_KAKE_RATE = 0 Then
                                     wM59_TNK = wM54.TRK_TNK_NUKI
-                                    PO_SourceTable = FK08GetUriTnk_SorceTable.TokHinTnk
+                                    PO_SourceTable = FK08GetUriTnk_SourceTable.TokHinTnk
                                     wIsGetTnk = True
                                 Else
                                     wM54KakeRate = wM54.M54_KAKE_RATE
@@ -808,7 +808,7 @@ Public Module FK08
                             End Select
 
                             ' Only the product master branch marks the source as Hin.
-                            PO_SourceTable = FK08GetUriTnk_SorceTable.Hin
+                            PO_SourceTable = FK08GetUriTnk_SourceTable.Hin
                             wIsGetTnk = True
                         Case Else '数量
                             Select Case PI_UriTnkArg.TKA_SYURUI
@@ -852,7 +852,7 @@ Public Module FK08
                                     End If
                             End Select
 
-                            PO_SourceTable = FK08GetUriTnk_SorceTable.Hin
+                            PO_SourceTable = FK08GetUriTnk_SourceTable.Hin
                             wIsGetTnk = True
                     End Select
 
@@ -2769,7 +2769,7 @@ USE_LASTTANKA_EXIT:
     Public Function GetUriTnk_Hanbai(ByVal PI_UriTnkArg As gtypFK08UriTnkArg,
                                      ByVal PI_HinCd As String,
                                      ByRef PO_UriTnk As Decimal,
-                                     ByRef PO_SourceTable As FK08GetUriTnk_SorceTable) As Integer
+                                     ByRef PO_SourceTable As FK08GetUriTnk_SourceTable) As Integer
         Return GetUriTnk(PI_UriTnkArg, "", PI_HinCd, 0, 0, 0, "", "", "", "", 0, 0, genmCutTnkKbn.None, PO_UriTnk, PO_SourceTable)
     End Function
 

@@ -66,7 +66,7 @@ Partial Public Class FRM_D53_001
                     End Select
                     txtHanbai3GenTanka.Value = genka
                     Dim uriTnk As Decimal
-                    Call GetUriTnk_Hanbai(g_FK08UriTnkArg, .HIN_CD, uriTnk, FK08GetUriTnk_SorceTable.None)
+                    Call GetUriTnk_Hanbai(g_FK08UriTnkArg, .HIN_CD, uriTnk, FK08GetUriTnk_SourceTable.None)
                     txtHanbai3Tanka.Value = uriTnk
                     ' Cost method and stock flag are kept per line in m_TargetHanbai. Clearing the
                     ' line resets them to StandardCost and Need.
@@ -112,7 +112,7 @@ Partial Public Class FRM_D53_001
                         End Select
                         txtHanbai3GenTanka.Value = genka
                         Dim uriTnk As Decimal
-                        Call GetUriTnk_Hanbai(g_FK08UriTnkArg, .HIN_CD, uriTnk, FK08GetUriTnk_SorceTable.None)
+                        Call GetUriTnk_Hanbai(g_FK08UriTnkArg, .HIN_CD, uriTnk, FK08GetUriTnk_SourceTable.None)
                         txtHanbai3Tanka.Value = uriTnk
                         m_TargetHanbai.Hanbai3_GenkaHou = .GENKA_HOU
                         m_TargetHanbai.Hanbai3_ZaikoYouhi = CType(.ZAIKO_YOUHI, genmZaikoYouhi)

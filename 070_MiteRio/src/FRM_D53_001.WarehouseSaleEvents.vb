@@ -468,7 +468,7 @@ Partial Public Class FRM_D53_001
 
                     ' The selling price is looked up with the shared g_FK08UriTnkArg, so it
                     ' follows whatever that argument holds at the time of the call.
-                    Call FK08.GetUriTnk_Hanbai(MDL_Main.g_FK08UriTnkArg, .HIN_CD, cTanka, FK08.FK08GetUriTnk_SorceTable.None)
+                    Call FK08.GetUriTnk_Hanbai(MDL_Main.g_FK08UriTnkArg, .HIN_CD, cTanka, FK08.FK08GetUriTnk_SourceTable.None)
 
                     txtHanbai1Tanka.Value = cTanka
                     ' The cost method and stock flag are stored per slot in m_TargetHanbai,
@@ -535,7 +535,7 @@ Partial Public Class FRM_D53_001
 
                         Dim cTanka As Decimal
 
-                        Call FK08.GetUriTnk_Hanbai(MDL_Main.g_FK08UriTnkArg, .HIN_CD, cTanka, FK08.FK08GetUriTnk_SorceTable.None)
+                        Call FK08.GetUriTnk_Hanbai(MDL_Main.g_FK08UriTnkArg, .HIN_CD, cTanka, FK08.FK08GetUriTnk_SourceTable.None)
 
                         txtHanbai1Tanka.Value = cTanka
                         m_TargetHanbai.Hanbai1_GenkaHou = .GENKA_HOU
@@ -718,7 +718,7 @@ trap_txtHanbai_Validated:
 
                     Dim cTanka As Decimal
 
-                    Call FK08.GetUriTnk_Hanbai(MDL_Main.g_FK08UriTnkArg, .HIN_CD, cTanka, FK08.FK08GetUriTnk_SorceTable.None)
+                    Call FK08.GetUriTnk_Hanbai(MDL_Main.g_FK08UriTnkArg, .HIN_CD, cTanka, FK08.FK08GetUriTnk_SourceTable.None)
 
                     txtHanbai2Tanka.Value = cTanka
                     m_TargetHanbai.Hanbai2_GenkaHou = .GENKA_HOU
@@ -782,7 +782,7 @@ trap_txtHanbai_Validated:
 
                         Dim cTanka As Decimal
 
-                        Call FK08.GetUriTnk_Hanbai(MDL_Main.g_FK08UriTnkArg, .HIN_CD, cTanka, FK08.FK08GetUriTnk_SorceTable.None)
+                        Call FK08.GetUriTnk_Hanbai(MDL_Main.g_FK08UriTnkArg, .HIN_CD, cTanka, FK08.FK08GetUriTnk_SourceTable.None)
 
                         txtHanbai2Tanka.Value = cTanka
                         m_TargetHanbai.Hanbai2_GenkaHou = .GENKA_HOU

@@ -426,7 +426,7 @@ Public Class FRM_D53_004
                         txtGenTanka.Value = tmpGenka
 
                         Dim tmpTanka As Decimal
-                        FK08.GetUriTnk_Hanbai(MDL_Main.g_FK08UriTnkArg, .HIN_CD, tmpTanka, FK08.FK08GetUriTnk_SorceTable.None)
+                        FK08.GetUriTnk_Hanbai(MDL_Main.g_FK08UriTnkArg, .HIN_CD, tmpTanka, FK08.FK08GetUriTnk_SourceTable.None)
                         txtTanka.Value = tmpTanka
 
                         '画面には表示しない情報の設定
@@ -466,7 +466,7 @@ Public Class FRM_D53_004
                         txtGenTanka.Value = tmpGenka
 
                         Dim tmpTanka As Decimal
-                        FK08.GetUriTnk_Hanbai(MDL_Main.g_FK08UriTnkArg, .HIN_CD, tmpTanka, FK08.FK08GetUriTnk_SorceTable.None)
+                        FK08.GetUriTnk_Hanbai(MDL_Main.g_FK08UriTnkArg, .HIN_CD, tmpTanka, FK08.FK08GetUriTnk_SourceTable.None)
                         txtTanka.Value = tmpTanka
 
                         '画面には表示しない情報の設定

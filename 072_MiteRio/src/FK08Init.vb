@@ -88,7 +88,7 @@ Partial Public Module FK08
 
 #Region "列挙体宣言"
     ' テーブル種別
-    Public Enum FK08GetUriTnk_SorceTable
+    Public Enum FK08GetUriTnk_SourceTable
         ''' <summary>
         ''' None remains when the lookup fails or the product is missing from the product master.
         ''' Hin marks a product-master price even when that price came out 0.

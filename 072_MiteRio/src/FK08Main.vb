@@ -19,7 +19,7 @@ Partial Public Module FK08
     Function GetUriTnk_Hanbai(ByVal PI_UriTnkArg As gtypFK08UriTnkArg,
                               ByVal PI_HinCd As String,
                               ByRef PO_UriTnk As Decimal,
-                              ByRef PO_SourceTable As FK08GetUriTnk_SorceTable) As Integer
+                              ByRef PO_SourceTable As FK08GetUriTnk_SourceTable) As Integer
 
         ' Lookup order: when TOKHIN_TANKA_KBN is 1 or above, a nonzero customer-product price is
         ' used as stored, with no rate applied. Otherwise the product-master price picked by
@@ -42,7 +42,7 @@ Partial Public Module FK08
 
         Try
             PO_UriTnk = 0
-            PO_SourceTable = FK08GetUriTnk_SorceTable.None
+            PO_SourceTable = FK08GetUriTnk_SourceTable.None
 
             '商品マスタの掛率使用可否FL取得
             Dim wRet1 As Integer = FK02_Search_Hin(PI_HinCd, False, Nothing, FK02.FK02Siyokbn.SiyoAll)
@@ -75,7 +75,7 @@ Partial Public Module FK08
                         ' instead.
                         If wMstTnk.TRK_TNK_NUKI <> 0 Then
                             wInitUriTnk = wMstTnk.TRK_TNK_NUKI
-                            PO_SourceTable = FK08GetUriTnk_SorceTable.TokHinTnk
+                            PO_SourceTable = FK08GetUriTnk_SourceTable.TokHinTnk
                             wIsSuccess_TokskHinTnk = True
                         End If
                     ElseIf wRtn = NO_DATA Then
@@ -116,7 +116,7 @@ Partial Public Module FK08
                             wInitUriTnk = gusrFK02_Hin.HGEN_TNK_NUKI * wKakeRateParam / 100
                     End Select
                     ' The source is Hin even when the selected master price is 0.
-                    PO_SourceTable = FK08GetUriTnk_SorceTable.Hin
+                    PO_SourceTable = FK08GetUriTnk_SourceTable.Hin
                     wIsSuccess_TokskHinTnk = True
                 ElseIf wRet1 = NO_DATA Then
                     '商品マスタになし
@@ -172,7 +172,7 @@ Partial Public Module FK08
                               ByVal PI_HinCd As String,
                               ByVal PI_HinSyuBnr As genmHinSyuBnr,
                               ByRef PO_UriTnk As Decimal,
-                              ByRef PO_SourceTable As FK08GetUriTnk_SorceTable,
+                              ByRef PO_SourceTable As FK08GetUriTnk_SourceTable,
                               ByVal PI_KihonFl As Boolean) As Integer
 
         ' Rental and basic-fee variant of GetUriTnk_Hanbai. Both the customer-product column and
@@ -192,7 +192,7 @@ Partial Public Module FK08
 
         Try
             PO_UriTnk = 0
-            PO_SourceTable = FK08GetUriTnk_SorceTable.None
+            PO_SourceTable = FK08GetUriTnk_SourceTable.None
 
             If CInt(PI_UriTnkArg.TOKHIN_TANKA_KBN) >= 1 Then
                 If Not wIsSuccess_TokskHinTnk Then
@@ -207,21 +207,21 @@ Partial Public Module FK08
                             Case genmHinSyuBnr.Rent_Ikkatu
                                 If wMstTnk.TRK_TNK_NUKI_RENT <> 0 Then
                                     wInitUriTnk = wMstTnk.TRK_TNK_NUKI_RENT
-                                    PO_SourceTable = FK08GetUriTnk_SorceTable.TokHinTnk
+                                    PO_SourceTable = FK08GetUriTnk_SourceTable.TokHinTnk
                                     wIsSuccess_TokskHinTnk = True
                                 End If
                             Case genmHinSyuBnr.Rent_HigimeIkkatu,
                                  genmHinSyuBnr.Rent_Higime
                                 If wMstTnk.TRK_TNK_NUKI_HI <> 0 Then
                                     wInitUriTnk = wMstTnk.TRK_TNK_NUKI_HI
-                                    PO_SourceTable = FK08GetUriTnk_SorceTable.TokHinTnk
+                                    PO_SourceTable = FK08GetUriTnk_SourceTable.TokHinTnk
                                     wIsSuccess_TokskHinTnk = True
                                 End If
                             Case genmHinSyuBnr.Rent_TukigimeOnly,
                                  genmHinSyuBnr.Rent_TukigimeHiwariNew
                                 If wMstTnk.TRK_TNK_NUKI_TUKI <> 0 Then
                                     wInitUriTnk = wMstTnk.TRK_TNK_NUKI_TUKI
-                                    PO_SourceTable = FK08GetUriTnk_SorceTable.TokHinTnk
+                                    PO_SourceTable = FK08GetUriTnk_SourceTable.TokHinTnk
                                     wIsSuccess_TokskHinTnk = True
                                 End If
                             ' SystemUse yields a basic-fee price only when PI_KihonFl is set.
@@ -230,7 +230,7 @@ Partial Public Module FK08
                                 If PI_KihonFl Then
                                     If wMstTnk.TRK_TNK_NUKI_KIHON <> 0 Then
                                         wInitUriTnk = wMstTnk.TRK_TNK_NUKI_KIHON
-                                        PO_SourceTable = FK08GetUriTnk_SorceTable.TokHinTnk
+                                        PO_SourceTable = FK08GetUriTnk_SourceTable.TokHinTnk
                                         wIsSuccess_TokskHinTnk = True
                                     End If
                                 End If
@@ -285,7 +285,7 @@ Partial Public Module FK08
                                     '商品：標準売上単価
                                     wInitUriTnk = gusrFK02_Hin.HURI_TNK_NUKI_RENT * wKakeRateParam / 100
                             End Select
-                            PO_SourceTable = FK08GetUriTnk_SorceTable.Hin
+                            PO_SourceTable = FK08GetUriTnk_SourceTable.Hin
                             wIsSuccess_TokskHinTnk = True
                         Case genmHinSyuBnr.Rent_HigimeIkkatu,
                              genmHinSyuBnr.Rent_Higime
@@ -309,7 +309,7 @@ Partial Public Module FK08
                                     '商品：標準売上単価
                                     wInitUriTnk = gusrFK02_Hin.HURI_TNK_NUKI_HI * wKakeRateParam / 100
                             End Select
-                            PO_SourceTable = FK08GetUriTnk_SorceTable.Hin
+                            PO_SourceTable = FK08GetUriTnk_SourceTable.Hin
                             wIsSuccess_TokskHinTnk = True
                         Case genmHinSyuBnr.Rent_TukigimeOnly,
                              genmHinSyuBnr.Rent_TukigimeHiwariNew
@@ -333,7 +333,7 @@ Partial Public Module FK08
                                     '商品：標準売上単価
                                     wInitUriTnk = gusrFK02_Hin.HURI_TNK_NUKI_TUKI * wKakeRateParam / 100
                             End Select
-                            PO_SourceTable = FK08GetUriTnk_SorceTable.Hin
+                            PO_SourceTable = FK08GetUriTnk_SourceTable.Hin
                             wIsSuccess_TokskHinTnk = True
                         ' Basic-fee columns are used only when PI_KihonFl is set.
                         Case genmHinSyuBnr.SystemUse
@@ -358,7 +358,7 @@ Partial Public Module FK08
                                         '商品：標準売上単価
                                         wInitUriTnk = gusrFK02_Hin.HURI_TNK_NUKI_KIHON * wKakeRateParam / 100
                                 End Select
-                                PO_SourceTable = FK08GetUriTnk_SorceTable.Hin
+                                PO_SourceTable = FK08GetUriTnk_SourceTable.Hin
                                 wIsSuccess_TokskHinTnk = True
                             End If
                     End Select

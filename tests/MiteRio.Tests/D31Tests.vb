@@ -329,7 +329,7 @@ Public Class D31Tests
         arg.Initialize()
         arg.TOKSK_CD = "TD31T"
         Dim tnk As Decimal = -1
-        Dim src As FK08.FK08GetUriTnk_SorceTable
+        Dim src As FK08.FK08GetUriTnk_SourceTable
         Assert.Equal(0, FK08.GetUriTnk(arg, "", "TD31HINA", 0, 0, 0, "P", "", "", m_Ymd, 1, 0, FKDef.genmCutTnkKbn.None, tnk, src))
         Assert.Equal(500D, tnk)
     End Sub
