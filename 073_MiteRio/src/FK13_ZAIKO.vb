@@ -108,13 +108,13 @@ Public Module FK13_ZAIKO
     ''' <summary>
     ''' 在庫計算
     ''' </summary>
-    ''' <param name="PI_SerachJoken">検索条件</param>
+    ''' <param name="PI_SearchJoken">検索条件</param>
     ''' <param name="PI_ListMeisaiinpInfo">現在計算中の在庫一覧</param>
     ''' <param name="PO_ListZaikoInfo">在庫情報</param>
     ''' <param name="PO_ErrMsg">エラー時メッセージ</param>
     ''' <returns>0:OK  -255:NG</returns>
     ''' <remarks>選択されている在庫情報から在庫データを取得し一覧データと利用してデータ作成を行う</remarks>
-    Public Function CalcZaiko(ByVal PI_SerachJoken As typZaikoCalcInfo _
+    Public Function CalcZaiko(ByVal PI_SearchJoken As typZaikoCalcInfo _
                                      , ByRef PI_ListMeisaiinpInfo As List(Of typZaikoCalcInfo) _
                                      , ByRef PO_ListZaikoInfo As List(Of typZaikoCalcInfo) _
                                      , ByRef PO_ErrMsg As String) As Integer
@@ -131,7 +131,7 @@ Public Module FK13_ZAIKO
         Try
 
             PO_ErrMsg = ""
-            m_ZaikoInfo = PI_SerachJoken
+            m_ZaikoInfo = PI_SearchJoken
             m_ListMeisaiinpInfo = PI_ListMeisaiinpInfo
 
             '' DataSetの作成
