@@ -1488,7 +1488,7 @@ Public Class LotLedgerForm
 
                 If txtLotNo.Text <> "" Then
 
-                    If SeeKLotRenban(txtLotNo.Text.Trim, lstLotInfo, strRtn) = 0 Then
+                    If SeekLotRenban(txtLotNo.Text.Trim, lstLotInfo, strRtn) = 0 Then
 
                         Dim intSelIdx As Integer = 0
                         ' With one match, intSelIdx stays 0 and that match is used without asking.

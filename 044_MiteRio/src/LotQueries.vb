@@ -152,7 +152,7 @@ Module LotQueries
     ''' Lists the stock rows whose lot number equals PI_LOT_No, newest lot-in date first.
     ''' PO_LotInfoLst must already exist, because it is cleared before the query.
     ''' </summary>
-    Public Function SeeKLotRenban(ByVal PI_LOT_No As String, ByRef PO_LotInfoLst As List(Of LotInfo), ByRef PO_ErrMsg As String) As Integer
+    Public Function SeekLotRenban(ByVal PI_LOT_No As String, ByRef PO_LotInfoLst As List(Of LotInfo), ByRef PO_ErrMsg As String) As Integer
 
         Dim SbSql As New StringBuilder
 
@@ -295,7 +295,7 @@ Module LotQueries
 
     ''' <summary>
     ''' Loads the header details for one lot serial number. PI_DenBnrCd picks which slip header is
-    ''' joined. Returns 15 on Com01Err.Inv, as SeeKLotRenban does.
+    ''' joined. Returns 15 on Com01Err.Inv, as SeekLotRenban does.
     ''' </summary>
     Public Function GetLotHdInfo(ByVal PI_LotRenban As Integer, ByVal PI_DenBnrCd As String, _
                                  ByRef PO_ds As DataSet, ByRef PO_ErrMsg As String) As Integer
@@ -374,7 +374,7 @@ Module LotQueries
                 Case "D"
             End Select
             ' Rows without a lot row or with an empty lot-in date are excluded, just as in
-            ' SeeKLotRenban.
+            ' SeekLotRenban.
             SbSql.AppendLine(" WHERE R33.LOT_IN_YMD <> '' AND R31.LOT_RENBAN = " & PI_LotRenban & " AND R31.KAISYA_CD ='" & gstrKaiCd & "' ")
 
 
@@ -418,7 +418,7 @@ Module LotQueries
 
 
     ''' <summary>
-    ''' One row of the SeeKLotRenban result. Initialize resets every field to "" or 0.
+    ''' One row of the SeekLotRenban result. Initialize resets every field to "" or 0.
     ''' </summary>
     Public Structure LotInfo
         Dim INOUT_YMD As String

@@ -31,7 +31,7 @@ Public Class LZ14Tests
     Public Sub SeeKLotRenban_lists_the_serials_of_a_lot_newest_first()
         Dim lst As New List(Of LotQueries.LotInfo)
         Dim msg As String = ""
-        Assert.True(LotQueries.SeeKLotRenban("TLZ14B", lst, msg) = 0, msg)
+        Assert.True(LotQueries.SeekLotRenban("TLZ14B", lst, msg) = 0, msg)
         Assert.Equal(2, lst.Count)
         Assert.Equal(99102, CInt(lst(0).LOT_RENBAN))
         Assert.Equal(99101, CInt(lst(1).LOT_RENBAN))
