@@ -656,7 +656,7 @@ Public Class FRM_DL03_001
                     sun(2) = dr("SUNPOU_3")          '寸法3
                     ' Zero sizes are skipped and " * " goes only between non-zero values: 30, 0, 5
                     ' shows "30 * 5", and three zeros leave the cell empty. The screen uses
-                    ' Decimal's own text while the label uses Formt_DecToString and "*" without
+                    ' Decimal's own text while the label uses Format_DecToString and "*" without
                     ' spaces, so the two can differ.
                     For cntr As Integer = 0 To 2     '寸法を連結して表示
                         If sunpouMoji <> "" Then
@@ -671,7 +671,7 @@ Public Class FRM_DL03_001
                     Next
                     .Cells(i, 5).Text = sunpouMoji
                     ' Length uses the same setting and two decimals as the label's L= text.
-                    .Cells(i, 6).Text = Formt_DecToString(dr("NAGASA"), m_Joken.SunpouInjiDecZero, 2)
+                    .Cells(i, 6).Text = Format_DecToString(dr("NAGASA"), m_Joken.SunpouInjiDecZero, 2)
                     .Cells(i, 7).Text = dr("INPMAN_RM").ToString
 
                     If m_frmSyori IsNot Nothing Then
@@ -977,11 +977,11 @@ Public Class FRM_DL03_001
                 For cntr As Integer = 0 To 2                           '寸法迄連結して表示
                     If sunpouMoji <> "" Then
                         If sun(cntr) <> 0 Then
-                            sunpouMoji &= "*" & Formt_DecToString(sun(cntr), m_Joken.SunpouInjiDecZero, 2)
+                            sunpouMoji &= "*" & Format_DecToString(sun(cntr), m_Joken.SunpouInjiDecZero, 2)
                         End If
                     Else
                         If sun(cntr) <> 0 Then
-                            sunpouMoji &= Formt_DecToString(sun(cntr), m_Joken.SunpouInjiDecZero, 2)
+                            sunpouMoji &= Format_DecToString(sun(cntr), m_Joken.SunpouInjiDecZero, 2)
                         End If
                     End If
                 Next
@@ -990,7 +990,7 @@ Public Class FRM_DL03_001
                 bpacDoc.GetObject("ob_HIN_NM_UNPOU").Text = CStr(m_dtPrintOn.Rows(i).Item("HIN_NM1")).Trim & " " & CStr(m_dtPrintOn.Rows(i).Item("KIKAKU")).Trim & " " & sunpouMoji
                 ' A zero length prints nothing rather than "L=0".
                 If CDec(m_dtPrintOn.Rows(i).Item("NAGASA")) <> 0 Then
-                    bpacDoc.GetObject("ob_NAGASA").Text = "L=" & Formt_DecToString(m_dtPrintOn.Rows(i).Item("NAGASA"), m_Joken.SunpouInjiDecZero, 2)
+                    bpacDoc.GetObject("ob_NAGASA").Text = "L=" & Format_DecToString(m_dtPrintOn.Rows(i).Item("NAGASA"), m_Joken.SunpouInjiDecZero, 2)
                 Else
                     ' All rows share one document, so an empty field must be set explicitly.
                     ' Otherwise the previous label's value would still be on it.
@@ -999,7 +999,7 @@ Public Class FRM_DL03_001
                 ' The quantity uses the quantity digit settings and is followed by the unit name;
                 ' a zero quantity prints blank.
                 If CDec(m_dtPrintOn.Rows(i).Item("INSU")) <> 0 Then
-                    bpacDoc.GetObject("ob_INSU").Text = Formt_DecToString(m_dtPrintOn.Rows(i).Item("INSU"), m_Joken.SurInjiDecZero, FK01.gKetaSUR_SYOSU_DISP) & CStr(m_dtPrintOn.Rows(i).Item("SUR_TANI_NM")).Trim
+                    bpacDoc.GetObject("ob_INSU").Text = Format_DecToString(m_dtPrintOn.Rows(i).Item("INSU"), m_Joken.SurInjiDecZero, FK01.gKetaSUR_SYOSU_DISP) & CStr(m_dtPrintOn.Rows(i).Item("SUR_TANI_NM")).Trim
                 Else
                     ' Cleared for the same reason as ob_NAGASA: the document keeps the last row's
                     ' text.
@@ -1045,7 +1045,7 @@ Public Class FRM_DL03_001
     ''' PI_unyoSettei is the number of decimal places, and PI_injiSettei decides how short decimals
     ''' are padded or trimmed.
     ''' </summary>
-    Private Function Formt_DecToString(ByVal PI_DecValue As Decimal, PI_injiSettei As MDL_DL03_001.enmInjiDecimalZero, PI_unyoSettei As Integer) As String
+    Private Function Format_DecToString(ByVal PI_DecValue As Decimal, PI_injiSettei As MDL_DL03_001.enmInjiDecimalZero, PI_unyoSettei As Integer) As String
 
         Dim Rtn As String
         Select Case PI_injiSettei
