@@ -482,7 +482,7 @@ Partial Public Class FRM_LS03_001
 
 
     Private Function SpdWriteKeisen(ByVal PI_Kei As Boolean, ByVal PI_TopRow As Integer, ByVal PI_LeftCol As Integer,
-                                   ByVal PI_RowCount As Integer, ByVal PI_ColCoount As Integer,
+                                   ByVal PI_RowCount As Integer, ByVal PI_ColCount As Integer,
                                    ByVal PI_LineTop As Boolean, ByVal PI_LineLeft As Boolean,
                                    ByVal PI_LineRight As Boolean, ByVal PI_LineBottom As Boolean) As Integer
         '********************************************************************
@@ -504,7 +504,7 @@ Partial Public Class FRM_LS03_001
             Dim spd As SheetView = spdMain.ActiveSheet
 
             ' CellRange takes a start row and column followed by counts, not end positions.
-            Dim rng As FarPoint.Win.Spread.Model.CellRange = New FarPoint.Win.Spread.Model.CellRange(PI_TopRow, PI_LeftCol, PI_RowCount, PI_ColCoount)
+            Dim rng As FarPoint.Win.Spread.Model.CellRange = New FarPoint.Win.Spread.Model.CellRange(PI_TopRow, PI_LeftCol, PI_RowCount, PI_ColCount)
 
             '罫線の太さ、種類を指定
             If PI_LineTop Then

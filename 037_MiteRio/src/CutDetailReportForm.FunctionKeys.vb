@@ -24,7 +24,7 @@ Partial Public Class CutDetailReportForm
     '   Argument    :   PI_TopRow       IN  Long            :開始行
     '                   PI_LeftCol      IN  Long            :開始列
     '                   PI_RowCount     IN  Long            :行数
-    '                   PI_ColCoount    IN  Long            :列数
+    '                   PI_ColCount    IN  Long            :列数
     '                   PI_LineTop      IN  Boolean         :上罫線あり=True
     '                   PI_LineLeft     IN  Boolean         :左罫線あり=True
     '                   PI_LineRight    IN  Boolean         :右罫線あり=True
@@ -34,7 +34,7 @@ Partial Public Class CutDetailReportForm
     '   機能      :   指定範囲に罫線を引く
     '   備考      :
     '-------------------------------------------------------------------------------
-    Private Function SpdWriteKeisen(ByVal PI_Kei As Boolean, ByVal PI_TopRow As Integer, ByVal PI_LeftCol As Integer, ByVal PI_RowCount As Integer, ByVal PI_ColCoount As Integer, ByVal PI_LineTop As Boolean, ByVal PI_LineLeft As Boolean, ByVal PI_LineRight As Boolean, ByVal PI_LineBottom As Boolean) As Integer
+    Private Function SpdWriteKeisen(ByVal PI_Kei As Boolean, ByVal PI_TopRow As Integer, ByVal PI_LeftCol As Integer, ByVal PI_RowCount As Integer, ByVal PI_ColCount As Integer, ByVal PI_LineTop As Boolean, ByVal PI_LineLeft As Boolean, ByVal PI_LineRight As Boolean, ByVal PI_LineBottom As Boolean) As Integer
 
         Const THIS_FUNC_NAME As String = "SpdWriteKeisen"
 
@@ -59,7 +59,7 @@ Partial Public Class CutDetailReportForm
             objKoumoku = Me.spdMain.ActiveSheet
             ' CellRange takes a start row and column plus counts, not end indexes. For example,
             ' (2, 0, 3, 5) covers rows 2 to 4 and columns 0 to 4.
-            objCell = New CellRange(PI_TopRow, PI_LeftCol, PI_RowCount, PI_ColCoount)
+            objCell = New CellRange(PI_TopRow, PI_LeftCol, PI_RowCount, PI_ColCount)
 
             If PI_LineTop = True Then
                 WW_TopKs = New FarPoint.Win.ComplexBorderSide(FarPoint.Win.ComplexBorderSideStyle.DoubleLine)
