@@ -125,7 +125,7 @@ Public Class MonthlyClosingForm
             v_InpMinYmd = ""
             Dim v_InpMaxYmd As String
             v_InpMaxYmd = ""
-            If GenUnyoInpYnd(v_InpMinYmd, v_InpMaxYmd, ERR_MSG) <> 0 Then
+            If GetUnyoInpYmd(v_InpMinYmd, v_InpMaxYmd, ERR_MSG) <> 0 Then
                 Exit Sub
             End If
             If v_InpMinYmd <> "" Then
@@ -807,9 +807,9 @@ Public Class MonthlyClosingForm
                     Exit Sub
                 End If
                 Call FK01.FK01_WriteOpeLog("実行", "入力可能年月日:" & txtYM.Text)
-                ' GenUnyoInpYnd writes both arguments, replacing the date computed above with the
+                ' GetUnyoInpYmd writes both arguments, replacing the date computed above with the
                 ' stored values. A label keeps its old text when a value comes back empty.
-                If GenUnyoInpYnd(v_NewInpMinMm, v_NewInpMaxMm, ERR_MSG) <> 0 Then
+                If GetUnyoInpYmd(v_NewInpMinMm, v_NewInpMaxMm, ERR_MSG) <> 0 Then
                     Exit Sub
                 End If
 

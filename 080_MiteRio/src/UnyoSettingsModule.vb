@@ -46,7 +46,7 @@ Module UnyoSettingsModule
     ''' <param name="PO_InpMinYmd">入力可能最小年月日</param>
     ''' <param name="PO_InpMaxYmd">入力可能最大年月日</param>
     ''' <param name="PO_ErrMsg">エラーメッセージ</param>
-    Public Function GenUnyoInpYnd(ByRef PO_InpMinYmd As String,
+    Public Function GetUnyoInpYmd(ByRef PO_InpMinYmd As String,
                                   ByRef PO_InpMaxYmd As String,
                                   ByRef PO_ErrMsg As String) As Integer
 

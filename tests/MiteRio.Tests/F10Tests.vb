@@ -100,7 +100,7 @@ Public Class F10Tests
     Public Sub InpMinYmd_UpdateAndRead()
         Dim msg As String = "", minYmd As String = "", maxYmd As String = ""
         Assert.Equal(0, UnyoSettingsModule.UpdateUnyoINP_MIN_YMD("20991201", msg))
-        Assert.Equal(0, UnyoSettingsModule.GenUnyoInpYnd(minYmd, maxYmd, msg))
+        Assert.Equal(0, UnyoSettingsModule.GetUnyoInpYmd(minYmd, maxYmd, msg))
         Assert.Equal("20991201", minYmd)
     End Sub
 
