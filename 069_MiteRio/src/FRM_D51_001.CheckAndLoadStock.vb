@@ -291,7 +291,7 @@ Partial Public Class FRM_D51_001
                 If radLotFl_Lot.Checked = True Then
                     .bLotFL = CheckedLotFl.CheckedLot
                 Else
-                    .bLotFL = CheckedLotFl.CheckedNomal
+                    .bLotFL = CheckedLotFl.CheckedNormal
                 End If
 
                 .DenYmd = txtDenYmd.Text                     '棚卸年月日

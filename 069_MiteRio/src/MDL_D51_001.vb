@@ -33,7 +33,7 @@ Module MDL_D51_001
         ''' both listed.
         ''' </summary>
         Sub Initialize()
-            bLotFL = CheckedLotFl.CheckedNomal
+            bLotFL = CheckedLotFl.CheckedNormal
             DenYmd = ""
             SoukoCd = ""
             HinCd_Fr = ""
@@ -52,7 +52,7 @@ Module MDL_D51_001
     End Structure
 
     Public Enum CheckedLotFl
-        CheckedNomal = 0
+        CheckedNormal = 0
         CheckedLot = 1
     End Enum
 

@@ -65,7 +65,7 @@ Public Class D51Tests
     Public Sub Book_stock_of_the_warehouse_is_listed_per_item()
         With MDL_D51_Main.D15_m_Joken
             .Initialize()
-            .bLotFL = MDL_D51_001.CheckedLotFl.CheckedNomal
+            .bLotFL = MDL_D51_001.CheckedLotFl.CheckedNormal
             .SoukoCd = "Z51"
             .DenYmd = "20260131"
         End With
