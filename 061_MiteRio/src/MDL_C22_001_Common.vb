@@ -438,7 +438,7 @@ Partial Module MDL_C22_001
     ''' Values are fixed at 0 and 1 explicitly, so reordering the members does not change them.
     ''' </summary>
     Public Enum genmImportFl As Integer
-        Nomal = 0
+        Normal = 0
         Imp = 1
     End Enum
     '取込検索条件
