@@ -46,7 +46,7 @@ Public Class FRM_LZ13_003
     End Enum
 
     '残明細在庫照会用データ
-    Public Structure typZanMeisaiSerchJoken
+    Public Structure typZanMeisaiSearchJoken
         ''' <summary>
         ''' KijunYmd is embedded as a quoted literal and compared with INOUT_YMD and NOUKI_YMD, so
         ''' it must use their format.
