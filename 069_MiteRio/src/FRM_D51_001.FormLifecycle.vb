@@ -117,7 +117,7 @@ Partial Public Class FRM_D51_001
         Dim iRet As Int32               'INT関数戻り値
         Dim Msg As String = ""          'ﾒｯｾｰｼﾞ
         Dim sValue As String = ""       'iniの値
-        Dim Syokika_Successed As Boolean = False    '初期化正常終了か（成功したときのみTrueに変更し、falseならShowしない）
+        Dim Syokika_Succeeded As Boolean = False    '初期化正常終了か（成功したときのみTrueに変更し、falseならShowしない）
 
         Try
             ''************************************************
@@ -261,7 +261,7 @@ Partial Public Class FRM_D51_001
             'ﾓｰﾄﾞ変更（新規（条件入力）モード）
             '------------------------------------------------------------------------------
             SubChangeMode(MyMode.Add_1)
-            Syokika_Successed = True
+            Syokika_Succeeded = True
         Catch ex As Exception
             Dim Sf As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
             Msg = ex.Message _
@@ -271,7 +271,7 @@ Partial Public Class FRM_D51_001
             ' Any Exit Sub above leaves this flag False, so every early return, not only an
             ' exception, puts the screen in the error mode. Finally still runs after Exit Sub
             ' inside Try.
-            If Syokika_Successed = False Then
+            If Syokika_Succeeded = False Then
                 '------------------------------------------------------------------------------
                 'ﾓｰﾄﾞ変更（異常終了モード）
                 '------------------------------------------------------------------------------
