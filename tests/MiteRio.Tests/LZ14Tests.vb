@@ -28,7 +28,7 @@ Public Class LZ14Tests
     End Sub
 
     <Fact>
-    Public Sub SeeKLotRenban_lists_the_serials_of_a_lot_newest_first()
+    Public Sub SeekLotRenban_lists_the_serials_of_a_lot_newest_first()
         Dim lst As New List(Of LotQueries.LotInfo)
         Dim msg As String = ""
         Assert.True(LotQueries.SeekLotRenban("TLZ14B", lst, msg) = 0, msg)
