@@ -3,7 +3,7 @@
 // modes (slip-number input, history view, quick view from another program), the reads of the purchase
 // history (DR31_SIR_HD_LOG / DR32_SIR_BD_LOG) and of the current slip (D31_SIR_HD / D32_SIR_BD), and the
 // display of one history entry. The slip-number box, the memo button, the spread layout and styles are
-// in FRM_DR31_001.cs; InitializeComponent in FRM_DR31_001_20250305_1.cs.
+// in FRM_DR31_001.cs; InitializeComponent in FRM_DR31_001.Designer.cs.
 using System;
 using System.Collections.Generic;
 using System.Data;
