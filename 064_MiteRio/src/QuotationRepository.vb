@@ -1417,36 +1417,36 @@ PROC_EXIT:
             strSQL.AppendLine(" '" & PI_HdStruct.MIT_NO.Trim.PadLeft(9) & "', ")
             strSQL.AppendLine(" '" & PI_HdStruct.DEN_YMD & "', ")
             strSQL.AppendLine(" '" & PI_HdStruct.TIKU_CD & "', ")
-            strSQL.AppendLine(" N'" & PI_HdStruct.TOKSK_TNO & "', ")
+            strSQL.AppendLine(" @TOKSK_TNO, ")
             strSQL.AppendLine(" '" & PI_HdStruct.SEQSK_CD & "', ")
             strSQL.AppendLine(" '" & PI_HdStruct.TOKSK_CD & "', ")
             strSQL.AppendLine(" N'" & Com06_ForSql(PI_HdStruct.TOKSK_NM1, False) & "', ")
             strSQL.AppendLine(" N'" & Com06_ForSql(PI_HdStruct.TOKSK_NM2, False) & "', ")
-            strSQL.AppendLine(" N'" & PI_HdStruct.GOTANTOU & "', ")
+            strSQL.AppendLine(" @GOTANTOU, ")
             strSQL.AppendLine(" " & PI_HdStruct.GENKAKE_FL & ", ")
             strSQL.AppendLine(" " & PI_HdStruct.TAX_PROC_FL & ", ")
             strSQL.AppendLine(" '" & PI_HdStruct.TAN_CD & "', ")
             strSQL.AppendLine(" '" & PI_HdStruct.BUKA_CD & "', ")
             strSQL.AppendLine(" '" & PI_HdStruct.JIGYOU_CD & "', ")
             strSQL.AppendLine(" '" & PI_HdStruct.PROJ_CD & "', ")
-            strSQL.AppendLine(" N'" & PI_HdStruct.KENMEI & "', ")
+            strSQL.AppendLine(" @KENMEI, ")
             strSQL.AppendLine(" '" & PI_HdStruct.NOUNYU_CD & "', ")
-            strSQL.AppendLine(" N'" & PI_HdStruct.NOUNYU_NM1 & "', ")
-            strSQL.AppendLine(" N'" & PI_HdStruct.NOUNYU_NM2 & "', ")
-            strSQL.AppendLine(" N'" & PI_HdStruct.POST_NO & "', ")
-            strSQL.AppendLine(" N'" & PI_HdStruct.ADR1 & "', ")
-            strSQL.AppendLine(" N'" & PI_HdStruct.ADR2 & "', ")
-            strSQL.AppendLine(" N'" & PI_HdStruct.TELNO & "', ")
+            strSQL.AppendLine(" @NOUNYU_NM1, ")
+            strSQL.AppendLine(" @NOUNYU_NM2, ")
+            strSQL.AppendLine(" @POST_NO, ")
+            strSQL.AppendLine(" @ADR1, ")
+            strSQL.AppendLine(" @ADR2, ")
+            strSQL.AppendLine(" @TELNO, ")
             strSQL.AppendLine(" " & PI_HdStruct.MIT_STATE & ", ")
             strSQL.AppendLine(" '" & Com06_ForSql(PI_HdStruct.JYU_KAKUDO, False) & "', ")
             strSQL.AppendLine(" " & PI_HdStruct.JYU_RELAY_FL & ", ")
             strSQL.AppendLine(" '" & PI_HdStruct.TEKI_CD & "', ")
-            strSQL.AppendLine(" N'" & PI_HdStruct.TEKI_NM1 & "', ")
-            strSQL.AppendLine(" N'" & PI_HdStruct.TEKI_NM2 & "', ")
-            strSQL.AppendLine(" N'" & PI_HdStruct.SHIHA_HOU & "', ")
-            strSQL.AppendLine(" N'" & PI_HdStruct.NOUNYU_KIGEN & "', ")
-            strSQL.AppendLine(" N'" & PI_HdStruct.YUKO_KIGEN & "', ")
-            strSQL.AppendLine(" N'" & PI_HdStruct.MEMO & "', ")
+            strSQL.AppendLine(" @TEKI_NM1, ")
+            strSQL.AppendLine(" @TEKI_NM2, ")
+            strSQL.AppendLine(" @SHIHA_HOU, ")
+            strSQL.AppendLine(" @NOUNYU_KIGEN, ")
+            strSQL.AppendLine(" @YUKO_KIGEN, ")
+            strSQL.AppendLine(" @MEMO, ")
             strSQL.AppendLine(" " & PI_HdStruct.CHECK_FL & ", ")
             strSQL.AppendLine(" " & PI_HdStruct.DENHA_FL & ", ")
             strSQL.AppendLine(" " & PI_HdStruct.IMPORT_FL & ", ")
@@ -1488,7 +1488,22 @@ PROC_EXIT:
             strSQL.AppendLine(") ")
 
             'SQL実行
-            com01err = m_Com01.RunSql(strSQL.ToString, intSQLRecCnt)
+            com01err = m_Com01.RunSql(strSQL.ToString, intSQLRecCnt, New SqlClient.SqlParameter() { _
+                New SqlClient.SqlParameter("@TOKSK_TNO", PI_HdStruct.TOKSK_TNO), _
+                New SqlClient.SqlParameter("@GOTANTOU", PI_HdStruct.GOTANTOU), _
+                New SqlClient.SqlParameter("@KENMEI", PI_HdStruct.KENMEI), _
+                New SqlClient.SqlParameter("@NOUNYU_NM1", PI_HdStruct.NOUNYU_NM1), _
+                New SqlClient.SqlParameter("@NOUNYU_NM2", PI_HdStruct.NOUNYU_NM2), _
+                New SqlClient.SqlParameter("@POST_NO", PI_HdStruct.POST_NO), _
+                New SqlClient.SqlParameter("@ADR1", PI_HdStruct.ADR1), _
+                New SqlClient.SqlParameter("@ADR2", PI_HdStruct.ADR2), _
+                New SqlClient.SqlParameter("@TELNO", PI_HdStruct.TELNO), _
+                New SqlClient.SqlParameter("@TEKI_NM1", PI_HdStruct.TEKI_NM1), _
+                New SqlClient.SqlParameter("@TEKI_NM2", PI_HdStruct.TEKI_NM2), _
+                New SqlClient.SqlParameter("@SHIHA_HOU", PI_HdStruct.SHIHA_HOU), _
+                New SqlClient.SqlParameter("@NOUNYU_KIGEN", PI_HdStruct.NOUNYU_KIGEN), _
+                New SqlClient.SqlParameter("@YUKO_KIGEN", PI_HdStruct.YUKO_KIGEN), _
+                New SqlClient.SqlParameter("@MEMO", PI_HdStruct.MEMO)})
             Select Case com01err
                 Case Com01Def.Com01Err.LockErr
                     '他端末もしくは自端末で処理中

@@ -112,6 +112,22 @@ Public Class D01Tests
         Assert.Equal(15, m_cls.GetOneDenpyo(hd1.MDATA_NO, one, msg, False))
     End Sub
 
+    <Fact>
+    Public Sub Quotation_with_an_apostrophe_in_its_subject_address_and_memo_is_registered()
+        Dim msg As String = "", wrn As String = ""
+        Dim hd As CLS_D01_Mit.gtypMitHd = NewSlip("T01Q", 1000D)
+        hd.KENMEI = "O'Brien's job"
+        hd.ADR1 = "1 King's Road"
+        hd.MEMO = "don't bend"
+        Assert.True(m_cls.InsertOneDenpyo(hd, FK01.gcnnMain.GetSvrTime(False), True, msg, wrn) = 0, msg)
+        Dim one As New CLS_D01_Mit.gtypMitHd
+        one.Initialize()
+        Assert.True(m_cls.GetOneDenpyo(hd.MDATA_NO, one, msg, True) = 0, msg)
+        Assert.Equal("O'Brien's job", one.KENMEI)
+        Assert.Equal("1 King's Road", one.ADR1)
+        Assert.Equal("don't bend", one.MEMO)
+    End Sub
+
 #Region "画面 FRM_D01_001"
     Private Shared Function CallForm(ByVal f As Form, ByVal name As String, ByVal ParamArray args() As Object) As Object
         Return f.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(f, args)
