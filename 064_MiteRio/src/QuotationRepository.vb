@@ -1563,36 +1563,36 @@ PROC_EXIT:
             strSQL.AppendLine(" MIT_NO = '" & PI_HdStruct.MIT_NO.Trim.PadLeft(9) & "', ")
             strSQL.AppendLine(" DEN_YMD = '" & PI_HdStruct.DEN_YMD & "', ")
             strSQL.AppendLine(" TIKU_CD = '" & PI_HdStruct.TIKU_CD & "', ")
-            strSQL.AppendLine(" TOKSK_TNO = N'" & PI_HdStruct.TOKSK_TNO & "', ")
+            strSQL.AppendLine(" TOKSK_TNO = @TOKSK_TNO, ")
             strSQL.AppendLine(" SEQSK_CD = '" & PI_HdStruct.SEQSK_CD & "', ")
             strSQL.AppendLine(" TOKSK_CD = '" & PI_HdStruct.TOKSK_CD & "', ")
             strSQL.AppendLine(" TOKSK_NM1 = N'" & Com06_ForSql(PI_HdStruct.TOKSK_NM1, False) & "', ")
             strSQL.AppendLine(" TOKSK_NM2 = N'" & Com06_ForSql(PI_HdStruct.TOKSK_NM2, False) & "', ")
-            strSQL.AppendLine(" GOTANTOU = N'" & PI_HdStruct.GOTANTOU & "', ")
+            strSQL.AppendLine(" GOTANTOU = @GOTANTOU, ")
             strSQL.AppendLine(" GENKAKE_FL = " & PI_HdStruct.GENKAKE_FL & ", ")
             strSQL.AppendLine(" TAX_PROC_FL = " & PI_HdStruct.TAX_PROC_FL & ", ")
             strSQL.AppendLine(" TAN_CD = '" & PI_HdStruct.TAN_CD & "', ")
             strSQL.AppendLine(" BUKA_CD = '" & PI_HdStruct.BUKA_CD & "', ")
             strSQL.AppendLine(" JIGYOU_CD = '" & PI_HdStruct.JIGYOU_CD & "', ")
             strSQL.AppendLine(" PROJ_CD = '" & PI_HdStruct.PROJ_CD & "', ")
-            strSQL.AppendLine(" KENMEI = N'" & PI_HdStruct.KENMEI & "', ")
+            strSQL.AppendLine(" KENMEI = @KENMEI, ")
             strSQL.AppendLine(" NOUNYU_CD = '" & PI_HdStruct.NOUNYU_CD & "', ")
-            strSQL.AppendLine(" NOUNYU_NM1 = N'" & PI_HdStruct.NOUNYU_NM1 & "', ")
-            strSQL.AppendLine(" NOUNYU_NM2 = N'" & PI_HdStruct.NOUNYU_NM2 & "', ")
-            strSQL.AppendLine(" POST_NO = N'" & PI_HdStruct.POST_NO & "', ")
-            strSQL.AppendLine(" ADR1 = N'" & PI_HdStruct.ADR1 & "', ")
-            strSQL.AppendLine(" ADR2 = N'" & PI_HdStruct.ADR2 & "', ")
-            strSQL.AppendLine(" TELNO = N'" & PI_HdStruct.TELNO & "', ")
+            strSQL.AppendLine(" NOUNYU_NM1 = @NOUNYU_NM1, ")
+            strSQL.AppendLine(" NOUNYU_NM2 = @NOUNYU_NM2, ")
+            strSQL.AppendLine(" POST_NO = @POST_NO, ")
+            strSQL.AppendLine(" ADR1 = @ADR1, ")
+            strSQL.AppendLine(" ADR2 = @ADR2, ")
+            strSQL.AppendLine(" TELNO = @TELNO, ")
             strSQL.AppendLine(" MIT_STATE = " & PI_HdStruct.MIT_STATE & ", ")
             strSQL.AppendLine(" JYU_KAKUDO = '" & Com06_ForSql(PI_HdStruct.JYU_KAKUDO, False) & "', ")
             strSQL.AppendLine(" JYU_RELAY_FL = " & PI_HdStruct.JYU_RELAY_FL & ", ")
             strSQL.AppendLine(" TEKI_CD = '" & PI_HdStruct.TEKI_CD & "', ")
-            strSQL.AppendLine(" TEKI_NM1 = N'" & PI_HdStruct.TEKI_NM1 & "', ")
-            strSQL.AppendLine(" TEKI_NM2 = N'" & PI_HdStruct.TEKI_NM2 & "', ")
-            strSQL.AppendLine(" SHIHA_HOU = N'" & PI_HdStruct.SHIHA_HOU & "', ")
-            strSQL.AppendLine(" NOUNYU_KIGEN = N'" & PI_HdStruct.NOUNYU_KIGEN & "', ")
-            strSQL.AppendLine(" YUKO_KIGEN = N'" & PI_HdStruct.YUKO_KIGEN & "', ")
-            strSQL.AppendLine(" MEMO = N'" & PI_HdStruct.MEMO & "', ")
+            strSQL.AppendLine(" TEKI_NM1 = @TEKI_NM1, ")
+            strSQL.AppendLine(" TEKI_NM2 = @TEKI_NM2, ")
+            strSQL.AppendLine(" SHIHA_HOU = @SHIHA_HOU, ")
+            strSQL.AppendLine(" NOUNYU_KIGEN = @NOUNYU_KIGEN, ")
+            strSQL.AppendLine(" YUKO_KIGEN = @YUKO_KIGEN, ")
+            strSQL.AppendLine(" MEMO = @MEMO, ")
             strSQL.AppendLine(" CHECK_FL = " & PI_HdStruct.CHECK_FL & ", ")
             strSQL.AppendLine(" DENHA_FL = " & PI_HdStruct.DENHA_FL & ", ")
             '--合計金額_総額最終計の算出
@@ -1635,7 +1635,22 @@ PROC_EXIT:
             strSQL.AppendLine(" KAISYA_CD = '" & PI_HdStruct.KAISYA_CD & "' ")
 
             'SQL実行
-            com01err = m_Com01.RunSql(strSQL.ToString, intSQLRecCnt)
+            com01err = m_Com01.RunSql(strSQL.ToString, intSQLRecCnt, New SqlClient.SqlParameter() { _
+                New SqlClient.SqlParameter("@TOKSK_TNO", PI_HdStruct.TOKSK_TNO), _
+                New SqlClient.SqlParameter("@GOTANTOU", PI_HdStruct.GOTANTOU), _
+                New SqlClient.SqlParameter("@KENMEI", PI_HdStruct.KENMEI), _
+                New SqlClient.SqlParameter("@NOUNYU_NM1", PI_HdStruct.NOUNYU_NM1), _
+                New SqlClient.SqlParameter("@NOUNYU_NM2", PI_HdStruct.NOUNYU_NM2), _
+                New SqlClient.SqlParameter("@POST_NO", PI_HdStruct.POST_NO), _
+                New SqlClient.SqlParameter("@ADR1", PI_HdStruct.ADR1), _
+                New SqlClient.SqlParameter("@ADR2", PI_HdStruct.ADR2), _
+                New SqlClient.SqlParameter("@TELNO", PI_HdStruct.TELNO), _
+                New SqlClient.SqlParameter("@TEKI_NM1", PI_HdStruct.TEKI_NM1), _
+                New SqlClient.SqlParameter("@TEKI_NM2", PI_HdStruct.TEKI_NM2), _
+                New SqlClient.SqlParameter("@SHIHA_HOU", PI_HdStruct.SHIHA_HOU), _
+                New SqlClient.SqlParameter("@NOUNYU_KIGEN", PI_HdStruct.NOUNYU_KIGEN), _
+                New SqlClient.SqlParameter("@YUKO_KIGEN", PI_HdStruct.YUKO_KIGEN), _
+                New SqlClient.SqlParameter("@MEMO", PI_HdStruct.MEMO)})
             Select Case com01err
                 Case Com01Def.Com01Err.LockErr
                     '他端末もしくは自端末で処理中

@@ -128,6 +128,26 @@ Public Class D01Tests
         Assert.Equal("don't bend", one.MEMO)
     End Sub
 
+    <Fact>
+    Public Sub Quotation_changed_to_an_apostrophe_in_its_subject_address_and_memo_is_updated()
+        Dim msg As String = "", wrn As String = ""
+        Dim svr As String = FK01.gcnnMain.GetSvrTime(False)
+        Dim hd As CLS_D01_Mit.gtypMitHd = NewSlip("T01U", 1000D)
+        Assert.True(m_cls.InsertOneDenpyo(hd, svr, True, msg, wrn) = 0, msg)
+        Dim one As New CLS_D01_Mit.gtypMitHd
+        one.Initialize()
+        Assert.True(m_cls.GetOneDenpyo(hd.MDATA_NO, one, msg, False) = 0, msg)
+        one.KENMEI = "O'Brien's job"
+        one.ADR1 = "1 King's Road"
+        one.MEMO = "don't bend"
+        one.KousinSiji = CLS_D01_Mit.enmKouSiji.Upd
+        Assert.True(m_cls.UpdateOneDenpyo(one, svr, True, msg) = 0, msg)
+        Assert.True(m_cls.GetOneDenpyo(hd.MDATA_NO, one, msg, True) = 0, msg)
+        Assert.Equal("O'Brien's job", one.KENMEI)
+        Assert.Equal("1 King's Road", one.ADR1)
+        Assert.Equal("don't bend", one.MEMO)
+    End Sub
+
 #Region "画面 FRM_D01_001"
     Private Shared Function CallForm(ByVal f As Form, ByVal name As String, ByVal ParamArray args() As Object) As Object
         Return f.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(f, args)
