@@ -1842,8 +1842,8 @@ PROC_EXIT:
             strSQL.AppendLine(" " & PI_BdStruct.JYU_SUMI_FL & ", ")
             strSQL.AppendLine(" '" & PI_BdStruct.SOUKO_CD & "', ")
             strSQL.AppendLine(" '" & PI_BdStruct.HIN_CD & "', ")
-            strSQL.AppendLine(" N'" & PI_BdStruct.HIN_NM1 & "', ")
-            strSQL.AppendLine(" N'" & PI_BdStruct.KIKAKU & "', ")
+            strSQL.AppendLine(" @HIN_NM1, ")
+            strSQL.AppendLine(" @KIKAKU, ")
             strSQL.AppendLine(" " & PI_BdStruct.SUNPOU_1 & ", ")
             strSQL.AppendLine(" " & PI_BdStruct.SUNPOU_2 & ", ")
             strSQL.AppendLine(" " & PI_BdStruct.SUNPOU_3 & ", ")
@@ -1868,7 +1868,7 @@ PROC_EXIT:
             strSQL.AppendLine(" " & PI_BdStruct.SUR & ", ")
             strSQL.AppendLine(" " & PI_BdStruct.MIT_NAGASA & ", ")
             strSQL.AppendLine(" " & PI_BdStruct.INSU & ", ")
-            strSQL.AppendLine(" N'" & PI_BdStruct.SUR_TANI_NM & "', ")
+            strSQL.AppendLine(" @SUR_TANI_NM, ")
             If PI_BdStruct.JUR <= 9999999 Then
                 strSQL.AppendLine(" " & PI_BdStruct.JUR & ", ")
             Else
@@ -1883,7 +1883,7 @@ PROC_EXIT:
             strSQL.AppendLine(" " & PI_BdStruct.GENKA & ", ")
             strSQL.AppendLine(" " & PI_BdStruct.GEN_ZEIOFF & ", ")
             strSQL.AppendLine(" " & PI_BdStruct.GEN_ZEI & ", ")
-            strSQL.AppendLine(" N'" & PI_BdStruct.BIKOU & "', ")
+            strSQL.AppendLine(" @BIKOU, ")
             strSQL.AppendLine(" '" & PI_BdStruct.SIRSK_CD & "', ")
             strSQL.AppendLine(" " & PI_BdStruct.HDATA_NO & ", ")
             strSQL.AppendLine(" '" & PI_BdStruct.HTU_NO.Trim.PadLeft(9) & "', ")
@@ -1896,7 +1896,11 @@ PROC_EXIT:
             strSQL.AppendLine(") ")
 
             'SQL実行
-            com01err = m_Com01.RunSql(strSQL.ToString, intSQLRecCnt)
+            com01err = m_Com01.RunSql(strSQL.ToString, intSQLRecCnt, New SqlClient.SqlParameter() { _
+                New SqlClient.SqlParameter("@HIN_NM1", PI_BdStruct.HIN_NM1), _
+                New SqlClient.SqlParameter("@KIKAKU", PI_BdStruct.KIKAKU), _
+                New SqlClient.SqlParameter("@SUR_TANI_NM", PI_BdStruct.SUR_TANI_NM), _
+                New SqlClient.SqlParameter("@BIKOU", PI_BdStruct.BIKOU)})
             Select Case com01err
                 Case Com01Def.Com01Err.PrKeyErr
                     '主キーエラー
@@ -1968,8 +1972,8 @@ PROC_EXIT:
             strSQL.AppendLine(" JYU_SUMI_FL = " & PI_BdStruct.JYU_SUMI_FL & ", ")
             strSQL.AppendLine(" SOUKO_CD = '" & PI_BdStruct.SOUKO_CD & "', ")
             strSQL.AppendLine(" HIN_CD = '" & PI_BdStruct.HIN_CD & "', ")
-            strSQL.AppendLine(" HIN_NM1 = N'" & PI_BdStruct.HIN_NM1 & "', ")
-            strSQL.AppendLine(" KIKAKU = N'" & PI_BdStruct.KIKAKU & "', ")
+            strSQL.AppendLine(" HIN_NM1 = @HIN_NM1, ")
+            strSQL.AppendLine(" KIKAKU = @KIKAKU, ")
             strSQL.AppendLine(" SUNPOU_1 = " & PI_BdStruct.SUNPOU_1 & ", ")
             strSQL.AppendLine(" SUNPOU_2 = " & PI_BdStruct.SUNPOU_2 & ", ")
             strSQL.AppendLine(" SUNPOU_3 = " & PI_BdStruct.SUNPOU_3 & ", ")
@@ -1994,7 +1998,7 @@ PROC_EXIT:
             strSQL.AppendLine(" SUR = " & PI_BdStruct.SUR & ", ")
             strSQL.AppendLine(" MIT_NAGASA = " & PI_BdStruct.MIT_NAGASA & ", ")
             strSQL.AppendLine(" INSU = " & PI_BdStruct.INSU & ", ")
-            strSQL.AppendLine(" SUR_TANI_NM = N'" & PI_BdStruct.SUR_TANI_NM & "', ")
+            strSQL.AppendLine(" SUR_TANI_NM = @SUR_TANI_NM, ")
             If PI_BdStruct.JUR <= 9999999 Then
                 strSQL.AppendLine(" JUR = " & PI_BdStruct.JUR & ", ")
             Else
@@ -2009,7 +2013,7 @@ PROC_EXIT:
             strSQL.AppendLine(" GENKA = " & PI_BdStruct.GENKA & ", ")
             strSQL.AppendLine(" GEN_ZEIOFF = " & PI_BdStruct.GEN_ZEIOFF & ", ")
             strSQL.AppendLine(" GEN_ZEI = " & PI_BdStruct.GEN_ZEI & ", ")
-            strSQL.AppendLine(" BIKOU = N'" & PI_BdStruct.BIKOU & "', ")
+            strSQL.AppendLine(" BIKOU = @BIKOU, ")
             strSQL.AppendLine(" SIRSK_CD = '" & PI_BdStruct.SIRSK_CD & "', ")
             strSQL.AppendLine(" HDATA_NO = " & PI_BdStruct.HDATA_NO & ", ")
             strSQL.AppendLine(" HTU_NO = '" & PI_BdStruct.HTU_NO.Trim.PadLeft(9) & "', ")
@@ -2024,7 +2028,11 @@ PROC_EXIT:
             strSQL.AppendLine(" KAISYA_CD = '" & PI_KaisyaCd & "' ")
 
             'SQL実行
-            com01err = m_Com01.RunSql(strSQL.ToString, intSQLRecCnt)
+            com01err = m_Com01.RunSql(strSQL.ToString, intSQLRecCnt, New SqlClient.SqlParameter() { _
+                New SqlClient.SqlParameter("@HIN_NM1", PI_BdStruct.HIN_NM1), _
+                New SqlClient.SqlParameter("@KIKAKU", PI_BdStruct.KIKAKU), _
+                New SqlClient.SqlParameter("@SUR_TANI_NM", PI_BdStruct.SUR_TANI_NM), _
+                New SqlClient.SqlParameter("@BIKOU", PI_BdStruct.BIKOU)})
             Select Case com01err
                 Case Com01Def.Com01Err.LockErr
                     '他端末もしくは自端末で処理中

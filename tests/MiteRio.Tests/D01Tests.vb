@@ -148,6 +148,32 @@ Public Class D01Tests
         Assert.Equal("don't bend", one.MEMO)
     End Sub
 
+    <Fact>
+    Public Sub Quotation_line_with_an_apostrophe_in_its_name_spec_and_remark_is_registered_and_updated()
+        Dim msg As String = "", wrn As String = ""
+        Dim svr As String = FK01.gcnnMain.GetSvrTime(False)
+        Dim hd As CLS_D01_Mit.gtypMitHd = NewSlip("T01L", 1000D)
+        Dim bd As CLS_D01_Mit.gtypMitBd = hd.Bd(0)
+        bd.HIN_NM1 = "FB 6x50 1/4' cut"
+        bd.BIKOU = "customer's spec"
+        hd.Bd(0) = bd
+        Assert.True(m_cls.InsertOneDenpyo(hd, svr, True, msg, wrn) = 0, msg)
+        Dim one As New CLS_D01_Mit.gtypMitHd
+        one.Initialize()
+        Assert.True(m_cls.GetOneDenpyo(hd.MDATA_NO, one, msg, False) = 0, msg)
+        Assert.Equal("FB 6x50 1/4' cut", one.Bd(0).HIN_NM1)
+        Assert.Equal("customer's spec", one.Bd(0).BIKOU)
+        bd = one.Bd(0)
+        bd.KIKAKU = "5'x10'"
+        bd.KousinSiji = CLS_D01_Mit.enmKouSiji.Upd
+        one.Bd(0) = bd
+        one.KousinSiji = CLS_D01_Mit.enmKouSiji.Upd
+        Assert.True(m_cls.UpdateOneDenpyo(one, svr, True, msg) = 0, msg)
+        Assert.True(m_cls.GetOneDenpyo(hd.MDATA_NO, one, msg, False) = 0, msg)
+        Assert.Equal("5'x10'", one.Bd(0).KIKAKU)
+        Assert.Equal("FB 6x50 1/4' cut", one.Bd(0).HIN_NM1)
+    End Sub
+
 #Region "画面 FRM_D01_001"
     Private Shared Function CallForm(ByVal f As Form, ByVal name As String, ByVal ParamArray args() As Object) As Object
         Return f.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(f, args)
