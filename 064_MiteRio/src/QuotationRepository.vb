@@ -42,6 +42,7 @@ Public Class CLS_D01_Mit
         Dim com01err As Com01Def.Com01Err
         Dim strSQL As String
         Dim ds As DataSet = Nothing
+        Dim prm As New List(Of SqlClient.SqlParameter)
 
         Try
             PO_ErrMsg = ""
@@ -54,11 +55,11 @@ Public Class CLS_D01_Mit
             End With
 
             'SQL文(データ取得)作成
-            strSQL = MakeSqlRead(PI_GetHdOnly)
+            strSQL = MakeSqlRead(prm, PI_GetHdOnly)
 
             ds = New DataSet
 
-            com01err = m_Com01.ExecuteAdapter(strSQL, ds, "")
+            com01err = m_Com01.ExecuteAdapter(strSQL, ds, "", prm.ToArray)
             If com01err <> Com01Def.Com01Err.Ok Then
                 If com01err = Com01Def.Com01Err.Inv Then
                     intFC = 15
@@ -124,6 +125,7 @@ PROC_EXIT:
         Dim com01err As Com01Def.Com01Err
         Dim strSQL As String
         Dim ds As DataSet = Nothing
+        Dim prm As New List(Of SqlClient.SqlParameter)
         Dim strctBuf As New gtypMitHd
 
         Try
@@ -136,11 +138,11 @@ PROC_EXIT:
             PO_DataList.Clear()
 
             'SQL文(データ取得)作成
-            strSQL = MakeSqlRead(PI_GetHdOnly)
+            strSQL = MakeSqlRead(prm, PI_GetHdOnly)
 
             ds = New DataSet
 
-            com01err = m_Com01.ExecuteAdapter(strSQL, ds, "")
+            com01err = m_Com01.ExecuteAdapter(strSQL, ds, "", prm.ToArray)
             If com01err <> Com01Def.Com01Err.Ok Then
                 If com01err = Com01Def.Com01Err.Inv Then
                     intFC = 15
@@ -198,10 +200,11 @@ PROC_EXIT:
     '-----------------------------------------------------------------------------------
     ' 見積データを読み込む実行するためのSQL文を作成（ヘッダー、ボディ、各マスタ）
     '-----------------------------------------------------------------------------------
-    ' 【引 数】PI_GetHdOnly  True=ヘッダーデータのみ取得処理、False=取得時ヘッダー、ボディデータ
+    ' 【引 数】PO_Params     検索条件の文字列を渡すSQLパラメータ（追加される）
+    '           PI_GetHdOnly  True=ヘッダーデータのみ取得処理、False=取得時ヘッダー、ボディデータ
     ' 【戻り値】実行用SQL文
     '-----------------------------------------------------------------------------------
-    Private Function MakeSqlRead(Optional ByVal PI_GetHdOnly As Boolean = False) As String
+    Private Function MakeSqlRead(ByVal PO_Params As List(Of SqlClient.SqlParameter), Optional ByVal PI_GetHdOnly As Boolean = False) As String
 
         Dim strSQL As New System.Text.StringBuilder
         Dim strWhere As String
@@ -217,44 +220,55 @@ PROC_EXIT:
                 strSQL.AppendLine(" MH.MDATA_NO <= " & .DataNo_To & " AND ")
             End If
             If .MitNo_Fr <> "" Then
-                strSQL.AppendLine(" MH.MIT_NO >= '" & .MitNo_Fr.Trim.PadLeft(9) & "' AND ")
+                strSQL.AppendLine(" MH.MIT_NO >= @MitNo_Fr AND ")
+                PO_Params.Add(New SqlClient.SqlParameter("@MitNo_Fr", .MitNo_Fr.Trim.PadLeft(9)))
             End If
             If .MitNo_To <> "" Then
-                strSQL.AppendLine(" MH.MIT_NO <= '" & .MitNo_To.Trim.PadLeft(9) & "' AND ")
+                strSQL.AppendLine(" MH.MIT_NO <= @MitNo_To AND ")
+                PO_Params.Add(New SqlClient.SqlParameter("@MitNo_To", .MitNo_To.Trim.PadLeft(9)))
             End If
             If .SeqskCd <> "" Then
-                strSQL.AppendLine(" MH.SEQSK_CD = '" & .SeqskCd & "' AND ")
+                strSQL.AppendLine(" MH.SEQSK_CD = @SeqskCd AND ")
+                PO_Params.Add(New SqlClient.SqlParameter("@SeqskCd", .SeqskCd))
             End If
             If .MitState <> -1 Then
                 strSQL.AppendLine(" MH.MIT_STATE = " & .MitState & " AND ")
             End If
             If .TokskCd <> "" Then
-                strSQL.AppendLine(" MH.TOKSK_CD = '" & .TokskCd & "' AND ")
+                strSQL.AppendLine(" MH.TOKSK_CD = @TokskCd AND ")
+                PO_Params.Add(New SqlClient.SqlParameter("@TokskCd", .TokskCd))
             End If
             If .TanCd <> "" Then
-                strSQL.AppendLine(" MH.TAN_CD = '" & .TanCd & "' AND ")
+                strSQL.AppendLine(" MH.TAN_CD = @TanCd AND ")
+                PO_Params.Add(New SqlClient.SqlParameter("@TanCd", .TanCd))
             End If
             If .DenYmd_Fr <> "" Then
-                strSQL.AppendLine(" MH.DEN_YMD >= '" & .DenYmd_Fr & "' AND ")
+                strSQL.AppendLine(" MH.DEN_YMD >= @DenYmd_Fr AND ")
+                PO_Params.Add(New SqlClient.SqlParameter("@DenYmd_Fr", .DenYmd_Fr))
             End If
             If .DenYmd_To <> "" Then
-                strSQL.AppendLine(" MH.DEN_YMD <= '" & .DenYmd_To & "' AND ")
+                strSQL.AppendLine(" MH.DEN_YMD <= @DenYmd_To AND ")
+                PO_Params.Add(New SqlClient.SqlParameter("@DenYmd_To", .DenYmd_To))
             End If
             If .TokskTno <> "" Then
-                strSQL.AppendLine(" MH.TOKSK_TNO = N'" & .TokskTno & "' AND ")
+                strSQL.AppendLine(" MH.TOKSK_TNO = @TokskTno AND ")
+                PO_Params.Add(New SqlClient.SqlParameter("@TokskTno", .TokskTno))
             End If
             If .Inpman <> "" Then
-                strSQL.AppendLine(" MH.INPMAN = '" & .Inpman & "' AND ")
+                strSQL.AppendLine(" MH.INPMAN = @Inpman AND ")
+                PO_Params.Add(New SqlClient.SqlParameter("@Inpman", .Inpman))
             End If
             If .ImportFl <> -1 Then
                 strSQL.AppendLine(" MH.IMPORT_FL = " & .ImportFl & " AND ")
             End If
             '登録年月日範囲
             If .Trk_Ymd_Fr <> "" Then
-                strSQL.AppendLine(" MH.TRK_YMD >= '" & .Trk_Ymd_Fr & "' AND ")
+                strSQL.AppendLine(" MH.TRK_YMD >= @Trk_Ymd_Fr AND ")
+                PO_Params.Add(New SqlClient.SqlParameter("@Trk_Ymd_Fr", .Trk_Ymd_Fr))
             End If
             If .Trk_Ymd_To <> "" Then
-                strSQL.AppendLine(" MH.TRK_YMD <= '" & .Trk_Ymd_To & "' AND ")
+                strSQL.AppendLine(" MH.TRK_YMD <= @Trk_Ymd_To AND ")
+                PO_Params.Add(New SqlClient.SqlParameter("@Trk_Ymd_To", .Trk_Ymd_To))
             End If
 
             '固定設定

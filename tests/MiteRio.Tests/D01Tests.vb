@@ -174,6 +174,21 @@ Public Class D01Tests
         Assert.Equal("FB 6x50 1/4' cut", one.Bd(0).HIN_NM1)
     End Sub
 
+    <Fact>
+    Public Sub Quotations_are_found_by_a_customer_contact_with_an_apostrophe()
+        Dim msg As String = "", wrn As String = ""
+        Dim hd As CLS_D01_Mit.gtypMitHd = NewSlip("T01S", 1000D)
+        Assert.True(m_cls.InsertOneDenpyo(hd, FK01.gcnnMain.GetSvrTime(False), True, msg, wrn) = 0, msg)
+        FK01.gcnnMain.RunSql("UPDATE D01_MIT_HD SET TOKSK_TNO = N'O''Neil' WHERE KAISYA_CD = '0001' AND MDATA_NO = " & hd.MDATA_NO)
+        Dim lst As New List(Of CLS_D01_Mit.gtypMitHd)
+        m_cls.m_Joken.Initialize()
+        m_cls.m_Joken.TokskCd = C_TOKSK
+        m_cls.m_Joken.TokskTno = "O'Neil"
+        Assert.True(m_cls.GetDenpyoLst(lst, msg, True) = 0, msg)
+        Assert.Equal(1, lst.Count)
+        Assert.Equal(hd.MDATA_NO, lst(0).MDATA_NO)
+    End Sub
+
 #Region "画面 FRM_D01_001"
     Private Shared Function CallForm(ByVal f As Form, ByVal name As String, ByVal ParamArray args() As Object) As Object
         Return f.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(f, args)
