@@ -11,28 +11,28 @@ Partial Module CellDefinitions
         Dim sbRet As New StringBuilder
 
         If PI_Joken.DenYmdFr <> "" Then
-            sbRet.AppendLine("H.DEN_YMD >= '" & PI_Joken.DenYmdFr & "' AND ")
+            sbRet.AppendLine("H.DEN_YMD >= '" & Com06.Com06_ForSql(PI_Joken.DenYmdFr, False) & "' AND ")
         End If
         If PI_Joken.DenYmdTo <> "" Then
-            sbRet.AppendLine("H.DEN_YMD <= '" & PI_Joken.DenYmdTo & "' AND ")
+            sbRet.AppendLine("H.DEN_YMD <= '" & Com06.Com06_ForSql(PI_Joken.DenYmdTo, False) & "' AND ")
         End If
         If PI_Joken.YoteiYmdFr <> "" Then
-            sbRet.AppendLine("H.YOTEI_YMD >= '" & PI_Joken.YoteiYmdFr & "' AND ")
+            sbRet.AppendLine("H.YOTEI_YMD >= '" & Com06.Com06_ForSql(PI_Joken.YoteiYmdFr, False) & "' AND ")
         End If
         If PI_Joken.YoteiYmdTo <> "" Then
-            sbRet.AppendLine("H.YOTEI_YMD <= '" & PI_Joken.YoteiYmdTo & "' AND ")
+            sbRet.AppendLine("H.YOTEI_YMD <= '" & Com06.Com06_ForSql(PI_Joken.YoteiYmdTo, False) & "' AND ")
         End If
         If PI_Joken.StartYmdFr <> "" Then
-            sbRet.AppendLine("H.START_YMD >= '" & PI_Joken.StartYmdFr & "' AND ")
+            sbRet.AppendLine("H.START_YMD >= '" & Com06.Com06_ForSql(PI_Joken.StartYmdFr, False) & "' AND ")
         End If
         If PI_Joken.StartYmdTo <> "" Then
-            sbRet.AppendLine("H.START_YMD <= '" & PI_Joken.StartYmdTo & "' AND ")
+            sbRet.AppendLine("H.START_YMD <= '" & Com06.Com06_ForSql(PI_Joken.StartYmdTo, False) & "' AND ")
         End If
         If PI_Joken.EndYmdFr <> "" Then
-            sbRet.AppendLine("H.END_YMD >= '" & PI_Joken.EndYmdFr & "' AND ")
+            sbRet.AppendLine("H.END_YMD >= '" & Com06.Com06_ForSql(PI_Joken.EndYmdFr, False) & "' AND ")
         End If
         If PI_Joken.EndYmdTo <> "" Then
-            sbRet.AppendLine("H.END_YMD <= '" & PI_Joken.EndYmdTo & "' AND ")
+            sbRet.AppendLine("H.END_YMD <= '" & Com06.Com06_ForSql(PI_Joken.EndYmdTo, False) & "' AND ")
         End If
 
 
@@ -174,10 +174,10 @@ Partial Module CellDefinitions
             sbRet.AppendLine("H.INPMAN = '" & PI_Joken.InpmanCd & "' AND ")
         End If
         If PI_Joken.ChgYmdFr <> "" Then
-            sbRet.AppendLine("H.CHG_YMD >= '" & Com06.Com06_DayFmt(PI_Joken.ChgYmdFr) & " 00:00:00' AND ")
+            sbRet.AppendLine("H.CHG_YMD >= '" & Com06.Com06_ForSql(Com06.Com06_DayFmt(PI_Joken.ChgYmdFr), False) & " 00:00:00' AND ")
         End If
         If PI_Joken.ChgYmdTo <> "" Then
-            sbRet.AppendLine("H.CHG_YMD <= '" & Com06.Com06_DayFmt(PI_Joken.ChgYmdTo) & " 23:59:59' AND ")
+            sbRet.AppendLine("H.CHG_YMD <= '" & Com06.Com06_ForSql(Com06.Com06_DayFmt(PI_Joken.ChgYmdTo), False) & " 23:59:59' AND ")
         End If
 
         ' 材料抽出の場合

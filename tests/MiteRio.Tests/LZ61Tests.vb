@@ -110,6 +110,16 @@ Public Class LZ61Tests
     End Sub
 
     <Fact>
+    Public Sub A_date_range_holding_a_quote_is_read_as_text_and_does_not_break_the_query()
+        '日付でない文字(引用符を含む)が入った伝票日付FROM: 文字列として比べ、SQL は壊れない
+        Dim j As Object = DenJoken()
+        j.PrdState_Mi = True
+        j.DenYmdFr = "2098'02"
+        Assert.Equal(New String() {"996151-1", "996151-2", "996152-1", "996153-1"},
+                     Rows(j).Select(Function(r) CInt(r("DATA_NO")) & "-" & CInt(r("LINE_NO"))).ToArray())
+    End Sub
+
+    <Fact>
     Public Sub An_unknown_report_name_is_refused()
         Dim j As Object = NewJoken()
         Dim msg As String = ""
