@@ -147,6 +147,9 @@ Partial Public Module FK01
                 Return IntResult
             End If
             '-追加設定情報取得
+            '共通スキンファイルの格納場所のログインID・PWD（プログラムには持たない）
+            Com05.Com05_IniGet(gstrRegDirNm & "\" & "ExtraConfig.ini", "FTP", "LoginUser", gstrFtpLoginUser)
+            Com05.Com05_IniGet(gstrRegDirNm & "\" & "ExtraConfig.ini", "FTP", "LoginPass", gstrFtpLoginPass)
             Dim strCommonRegDir As String = ""
             IntRet = Com05.Com05_IniGet(gstrRegDirNm & "\" & "ExtraConfig.ini", "Path", "CommonRegDir", strCommonRegDir)
             If IntRet = 0 And strCommonRegDir <> "" Then

@@ -73,10 +73,10 @@ Partial Public Module FK01
 
     ''' <summary>共通スキンファイルの格納場所</summary>
     Public Const GC_FTP_DIR As String = "ftp://ftp.vendor.example/home/ftp_dl/"
-    ''' <summary>共通スキンファイルの格納場所ログインID</summary>
-    Public Const GC_FTP_LOGIN_USER As String = "admin"
-    ''' <summary>共通スキンファイルの格納場所ログインPWD</summary>
-    Public Const GC_FTP_LOGIN_PASS As String = "FTP_PASSWORD"
+    ''' <summary>共通スキンファイルの格納場所ログインID（Reg\ExtraConfig.ini の [FTP] LoginUser を FK01_Initialize で取得）</summary>
+    Public gstrFtpLoginUser As String = ""
+    ''' <summary>共通スキンファイルの格納場所ログインPWD（Reg\ExtraConfig.ini の [FTP] LoginPass を FK01_Initialize で取得）</summary>
+    Public gstrFtpLoginPass As String = ""
 #End Region
 
 #Region "伝票区分"
