@@ -151,10 +151,10 @@ Public Class M42Tests
     '==========================================================================================
 
     ''' <summary>担当者 9999（全権限）で画面を開く。仕入先分類・決済方法はマスタ登録で入れた行として用意する</summary>
-    Private Shared Function NewForm() As FRM_M42_001
+    Private Shared Function NewForm(Optional ByVal PI_Kyoka As Integer = FK01.GC_KENGEN_MASK_ALL) As FRM_M42_001
         FK01.gcnnMain.RunSql("INSERT INTO M41_SIRSK_BNR (KAISYA_CD, SIRSK_BNR_CD, SIRSK_BNR_NM, INPMAN) VALUES ('0001', 'T42', N'テスト分類', '9999')")
         FK01.gcnnMain.RunSql("INSERT INTO M23_KAISYU (KAISYA_CD, KAISYU_CD, KAISYU_NM, LINE_NO, INPMAN) VALUES ('0001', 'T42', N'テスト決済', 1, '9999')")
-        FK01.glngKyokaKbn = FK01.GC_KENGEN_MASK_ALL
+        FK01.glngKyokaKbn = PI_Kyoka
         Dim f As New FRM_M42_001
         f.Show()
         Application.DoEvents()
@@ -247,6 +247,17 @@ Public Class M42Tests
             Assert.Equal("テスト鋼材", CStr(q("SIRSK_NM1")))
             Assert.Equal("大阪市北区", CStr(q("ADR1")))
             Assert.Equal("TM42Q", CStr(q("SIHSK_CD")).Trim)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Form_keeps_print_off_for_an_existing_supplier_when_the_user_may_not_print()
+        Write(New List(Of CLS_M42_Sirsk.gtypSirsk) From {NewSirsk("TM42A", "テスト仕入先A", MstDef.defKousin.Add)})
+        Using f As FRM_M42_001 = NewForm(FK01.GC_KENGEN_MASK_ALL - FK01.GC_KENGEN_MASK_PRINT)
+            EnterCode(f, "TM42A")
+            Assert.Equal("修正", f.lblMode.Text)
+            Assert.True(f.btnF9.Enabled)
+            Assert.False(f.btnF10.Enabled)
         End Using
     End Sub
 
