@@ -127,4 +127,17 @@ Public Class LZ15Tests
         Assert.Equal(New Integer() {991501}, orgRenban.ToArray)
         Assert.Equal("TLZ15A", orgNo(0).Trim)
     End Sub
+
+    <Fact>
+    Public Sub Tree_text_of_a_product_printed_by_its_spec_gives_the_fourth_dimension_its_unit()
+        '寸法印字フラグ 1 の品: 規格(品名2)と寸法4を単位付きで
+        Seed("UPDATE M52_HIN SET SUNPOU_INJI_FL = 1, HIN_NM2 = N'SUS304', SUNPOU_4_TANI = 'mm' WHERE KAISYA_CD = '0001' AND HIN_CD = 'TLZ15HIN'")
+        Seed("UPDATE R31_SOUKO_HIN SET SUNPOU_4 = 100 WHERE KAISYA_CD = '0001' AND HIN_CD = 'TLZ15HIN'")
+        Dim ds As New DataSet, msg As String = ""
+        Assert.True(MDL_LZ15_001.FncGetSqlTraceTree(991501, ds, msg) = 0, msg)
+        Using frm As New FRM_LZ15_001
+            Dim mi As Reflection.MethodInfo = GetType(FRM_LZ15_001).GetMethod("MakeSunpouMoji", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            Assert.Equal("SUS304 x 100mm", CStr(mi.Invoke(frm, New Object() {ds.Tables(0).Rows(0)})))
+        End Using
+    End Sub
 End Class
