@@ -297,7 +297,9 @@ Partial Public Class OrderSearchForm
             '   ヘッダの検索SQL
             '=================================================================================================================================================================================
             strSQL.Length = 0
-            If FK01.gunyDEN_SEARCH_TOP = 0 Then
+            ' With log data included, the cap is left to the union below, which applies it after
+            ' sorting.
+            If FK01.gunyDEN_SEARCH_TOP = 0 OrElse radLogData_Include.Checked Then
                 ' DISTINCT is needed because joining detail rows gives one row per detail line. It
                 ' folds them back to one row per header.
                 strSQL.AppendLine("SELECT DISTINCT ")
@@ -441,7 +443,7 @@ Partial Public Class OrderSearchForm
             'ログデータを含める場合
             If radLogData_Include.Checked Then
                 strSQL.Length = 0
-                If FK01.gunyDEN_SEARCH_TOP = 0 Then
+                If FK01.gunyDEN_SEARCH_TOP = 0 OrElse radLogData_Include.Checked Then
                     strSQL.AppendLine("SELECT DISTINCT ")
                 Else
                     strSQL.AppendLine("SELECT DISTINCT TOP " + CStr(FK01.gunyDEN_SEARCH_TOP) + " ")
@@ -772,8 +774,8 @@ Partial Public Class OrderSearchForm
                 If FK01.gunyDEN_SEARCH_TOP = 0 Then
                     strSQL.AppendLine("SELECT DISTINCT ")
                 Else
-                    ' The cap is applied per branch and again here. With a cap of 100, up to 100
-                    ' live and 100 log rows are unioned, and only 100 of those 200 are returned.
+                    ' The branches carry no cap, so it is applied only here, to the sorted union.
+                    ' With a cap of 100, the first 100 rows in the chosen order are returned.
                     strSQL.AppendLine("SELECT DISTINCT TOP " + CStr(FK01.gunyDEN_SEARCH_TOP) + " ")
                 End If
                 ' Outer DISTINCT removes duplicates that UNION ALL keeps. Live and log rows always

@@ -21,6 +21,8 @@ Public Class LZ63Tests
         FK01.gcnnMain.RunSql("DELETE FROM D63_CUT WHERE KAISYA_CD = '0001' AND DATA_NO BETWEEN 996311 AND 996313")
         FK01.gcnnMain.RunSql("DELETE FROM C06_DENKU WHERE KAISYA_CD = '0001' AND DENKU_CD = 'Z63'")
         FK01.gcnnMain.RunSql("DELETE FROM D41_NYUSYU_HD WHERE KAISYA_CD = '0001' AND DATA_NO BETWEEN 996321 AND 996323")
+        FK01.gcnnMain.RunSql("DELETE FROM D06_JYU_HD WHERE KAISYA_CD = '0001' AND JDATA_NO BETWEEN 996331 AND 996333")
+        FK01.gcnnMain.RunSql("DELETE FROM DR06_JYU_HD_LOG WHERE KAISYA_CD = '0001' AND JDATA_NO BETWEEN 996331 AND 996333")
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -122,6 +124,40 @@ Public Class LZ63Tests
             f.spd1_Main.AddSelection(1, 0, 2, 1)
             f.btnSelect.PerformClick()
             Assert.Equal(New Integer() {996323, 996322, 996321}, SlipLookup.m_SansyoInfo.SelectedRecords.Select(Function(r) r.DATA_NO).ToArray())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Order_search_with_log_data_and_a_row_cap_lists_the_newest_orders()
+        '受注参照(部品 037): 表示件数の上限 2、ログデータを含めて検索(既定の並びは受注日の降順)
+        FK01.gcnnMain.RunSql("INSERT INTO D06_JYU_HD (KAISYA_CD, JDATA_NO, JYU_NO, DEN_YMD) VALUES " &
+                             "('0001', 996331, '  9963310', '20980201'), ('0001', 996332, '  9963320', '20980202'), ('0001', 996333, '  9963330', '20980203')")
+        FK01.gcnnMain.RunSql("INSERT INTO DR06_JYU_HD_LOG (KAISYA_CD, JDATA_NO, JYU_NO, DEN_YMD, MNT_YMD, LOG_FL) VALUES " &
+                             "('0001', 996331, '  9963310', '20980131', '20980131', 4)")
+        '受注参照の画面は部品 083 にも同じ名前の画面があるため、共通ライブラリの型を名前で作る
+        Dim frmType As Type = GetType(OrderLookup).Assembly.GetType("MiteRio.OrderSearchForm", True)
+        Dim cond As New OrderLookup.gtypFK03JyuInitialCond With {.Default_SyukkaFl = OrderLookup.genmFK03InitialCond_SyukkaFl.Any,
+                                                                     .Default_LogData = OrderLookup.genmFK03JyuInitialCond_LogData.Include}
+        Using closer As Timer = ReportOutput.CloseMessageBoxes(), layout As New ProgramLayout("LZ63", "切断明細表"),
+              owner As New Form With {.Name = "LZ63Test"}, f As Form = CType(Activator.CreateInstance(frmType, cond), Form)
+            FK01.gunyDEN_SEARCH_TOP = 2
+            Try
+                Dim ctl As Func(Of String, Control) = Function(nm) f.Controls.Find(nm, True)(0)
+                owner.Show()
+                f.Show(owner)
+                ctl("txtJyuYmd_Fr").Text = "20980101"
+                ctl("txtJyuYmd_To").Text = "20980228"
+                CType(ctl("btnSearch"), Button).PerformClick()
+                Dim limit As DateTime = Now.AddSeconds(30)
+                Do While Not ctl("btnSelect").Enabled AndAlso Now < limit
+                    Application.DoEvents()
+                    Threading.Thread.Sleep(50)
+                Loop
+                Dim ds As DataSet = CType(CType(ctl("spd1"), FarPoint.Win.Spread.FpSpread).ActiveSheet.DataSource, DataSet)
+                Assert.Equal(New Integer() {996333, 996332}, ds.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) CInt(r("JDATA_NO"))).ToArray())
+            Finally
+                FK01.gunyDEN_SEARCH_TOP = 0
+            End Try
         End Using
     End Sub
 
