@@ -193,8 +193,8 @@ Module MDL_LU61_001
             SQL.AppendLine("M29.BUKA_CD,")
             ' Only digits are accepted because the month number becomes part of a column name and
             ' cannot be quoted. For example, "4" reads TUKI_YSN_4, and a stored 1500 is returned
-            ' as 150000.
-            SQL.AppendLine("SUM(TUKI_YSN_" & SqlColumnNo(PI_Tuki) & ") * 100 AS MOKUKIN")
+            ' as 1500000.
+            SQL.AppendLine("SUM(TUKI_YSN_" & SqlColumnNo(PI_Tuki) & ") * 1000 AS MOKUKIN")
             SQL.AppendLine("FROM M93_TANTO_YOSAN AS M93")
             SQL.AppendLine("LEFT JOIN M29_TANTO AS M29 ON")
             SQL.AppendLine("M93.KAISYA_CD=M29.KAISYA_CD AND")

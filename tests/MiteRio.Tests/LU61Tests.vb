@@ -109,6 +109,24 @@ Public Class LU61Tests
         End Using
     End Sub
 
+    ''' <summary>基準日 2024/05/15 の部課別目標(F5 の集計)から部課 Z061 の行を取り出す</summary>
+    Private Shared Function MokuOfZ061(ByVal PI_Jigyou As String) As DataRow()
+        Using f As New FRM_LU61_001
+            Dim jk As New MDL_LU61_001.Joken
+            jk.Kikan = "20240515"
+            jk.TokJigyouCd = PI_Jigyou
+            Dim msg As String = ""
+            Assert.True(f.GetGaikyo(jk, True, msg) = 0, msg)
+            Return f.m_dtMoku.Select("BUKA_CD = 'Z061'")
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub Department_target_is_in_yen_as_the_month_target_is()
+        '予算 1500 + 500 (千円) は当月度の売上目標と同じく 2,000,000
+        Assert.Contains(2000000D, MokuOfZ061(C_JIGYOU).Select(Function(r) CDec(r("MOKUKIN"))))
+    End Sub
+
     <Fact>
     Public Sub Empty_month_or_date_is_refused()
         Dim ds As New DataSet, msg As String = ""
