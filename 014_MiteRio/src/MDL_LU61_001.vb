@@ -207,11 +207,12 @@ Module MDL_LU61_001
             ' JIGYOU_CD is empty.
             SQL.AppendLine("JIGYOU_CD ='" & SqlText(PI_TokJigyou) & "' AND")
             SQL.AppendLine("M29.SIYO_KBN =1 AND")
+            ' URI_ARA_FL 0 selects sales targets, as in ToMonth_Uri_Mokukin.
+            SQL.AppendLine("M93.URI_ARA_FL=0 AND")
             ' There is no SETL_YMD condition, so budget rows for every fiscal period are summed
             ' together.
             SQL.AppendLine("M93.KAISYA_CD ='" & SqlText(gstrKaiCd) & "'")
-            ' URI_ARA_FL is grouped but not selected, so one department can appear in two rows
-            ' that the columns cannot tell apart.
+            ' With URI_ARA_FL fixed, each department gives one row.
             SQL.AppendLine("GROUP BY JIGYOU_CD ,M29.BUKA_CD,M93.URI_ARA_FL")
 
             If gcnnMain.ExecuteAdapter(SQL.ToString, PO_ds, "") < 0 Then

@@ -105,7 +105,7 @@ Public Class LU61Tests
             Assert.Equal(700D, CDec(dt.Rows(2)("売上高")))       '前年同月度
             Assert.Equal(8000D, CDec(dt.Rows(3)("売上高")))      '年度累計
             Assert.Equal(2, f.m_dtTanBest.Rows.Count)
-            Assert.Equal(2, f.m_dtMoku.Rows.Count)
+            Assert.Equal(1, f.m_dtMoku.Rows.Count)
         End Using
     End Sub
 
@@ -125,6 +125,12 @@ Public Class LU61Tests
     Public Sub Department_target_is_in_yen_as_the_month_target_is()
         '予算 1500 + 500 (千円) は当月度の売上目標と同じく 2,000,000
         Assert.Contains(2000000D, MokuOfZ061(C_JIGYOU).Select(Function(r) CDec(r("MOKUKIN"))))
+    End Sub
+
+    <Fact>
+    Public Sub Department_target_leaves_out_the_gross_profit_target()
+        '粗利予算(URI_ARA_FL 1)の 300 は売上目標の行にならない
+        Assert.Single(MokuOfZ061(C_JIGYOU))
     End Sub
 
     <Fact>
