@@ -163,7 +163,7 @@ Public Class FRM_LU61_001
             If ToMonth_Uri_Mokuarari(setl, tuki, jigyou, ds, PO_ErrMsg) <> 0 Then Return -255
             row("粗利目標") = FirstValue(ds, "ARARI")
             ds = New DataSet
-            If ToMonth_Uri_Moku(tuki, jigyou, ds, PO_ErrMsg) <> 0 Then Return -255
+            If ToMonth_Uri_Moku(setl, tuki, jigyou, ds, PO_ErrMsg) <> 0 Then Return -255
             m_dtMoku = FirstTable(ds)
         End If
 

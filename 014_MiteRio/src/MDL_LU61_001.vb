@@ -172,13 +172,14 @@ Module MDL_LU61_001
     ''' <summary>
     ''' 指定した月度の売上目標(１年)を出す
     ''' </summary>
+    ''' <param name="PI_Setl_Ymd">決算期</param>
     ''' <param name="PI_Tuki">１年の月度</param>
     ''' <param name="PI_TokJigyou">特定事業所CD</param>
     ''' <param name="PO_ds">データセット</param>
     ''' <param name="PO_ErrMsg"></param>
     ''' <returns>0:正常　-255:失敗</returns>
     ''' <remarks></remarks>
-    Public Function ToMonth_Uri_Moku(ByVal PI_Tuki As String, ByVal PI_TokJigyou As String, _
+    Public Function ToMonth_Uri_Moku(ByVal PI_Setl_Ymd As String, ByVal PI_Tuki As String, ByVal PI_TokJigyou As String, _
                                          ByRef PO_ds As DataSet, ByRef PO_ErrMsg As String) As Integer
 
         Dim SQL As New StringBuilder
@@ -209,8 +210,8 @@ Module MDL_LU61_001
             SQL.AppendLine("M29.SIYO_KBN =1 AND")
             ' URI_ARA_FL 0 selects sales targets, as in ToMonth_Uri_Mokukin.
             SQL.AppendLine("M93.URI_ARA_FL=0 AND")
-            ' There is no SETL_YMD condition, so budget rows for every fiscal period are summed
-            ' together.
+            ' Only the budget of the given fiscal period is read.
+            SQL.AppendLine("M93.SETL_YMD ='" & SqlText(PI_Setl_Ymd) & "' AND")
             SQL.AppendLine("M93.KAISYA_CD ='" & SqlText(gstrKaiCd) & "'")
             ' With URI_ARA_FL fixed, each department gives one row.
             SQL.AppendLine("GROUP BY JIGYOU_CD ,M29.BUKA_CD,M93.URI_ARA_FL")

@@ -134,6 +134,12 @@ Public Class LU61Tests
     End Sub
 
     <Fact>
+    Public Sub Department_target_reads_the_budget_of_the_day_s_fiscal_period_only()
+        FK01.gcnnMain.RunSql("INSERT INTO M93_TANTO_YOSAN (KAISYA_CD, SETL_YMD, TAN_CD, URI_ARA_FL, TUKI_YSN_2) VALUES ('0001', '20240399', 'Z061', 0, 700)")
+        Assert.Equal(2000000D, CDec(MokuOfZ061(C_JIGYOU).Single()("MOKUKIN")))
+    End Sub
+
+    <Fact>
     Public Sub Empty_month_or_date_is_refused()
         Dim ds As New DataSet, msg As String = ""
         Assert.Equal(-255, MDL_LU61_001.ToMonth_Uri_Mokukin("20250399", "", C_JIGYOU, ds, msg))
