@@ -174,7 +174,7 @@ Module MDL_LU61_001
     ''' </summary>
     ''' <param name="PI_Setl_Ymd">決算期</param>
     ''' <param name="PI_Tuki">１年の月度</param>
-    ''' <param name="PI_TokJigyou">特定事業所CD</param>
+    ''' <param name="PI_TokJigyou">特定事業所CD     空なら、ALL</param>
     ''' <param name="PO_ds">データセット</param>
     ''' <param name="PO_ErrMsg"></param>
     ''' <returns>0:正常　-255:失敗</returns>
@@ -204,9 +204,9 @@ Module MDL_LU61_001
             SQL.AppendLine("M28.KAISYA_CD=M29.KAISYA_CD AND")
             SQL.AppendLine("M28.BUKA_CD=M29.BUKA_CD")
             SQL.AppendLine("WHERE ")
-            ' This filter is always applied here, so an empty code matches only rows whose
-            ' JIGYOU_CD is empty.
-            SQL.AppendLine("JIGYOU_CD ='" & SqlText(PI_TokJigyou) & "' AND")
+            If PI_TokJigyou <> "" Then
+                SQL.AppendLine("JIGYOU_CD ='" & SqlText(PI_TokJigyou) & "' AND")
+            End If
             SQL.AppendLine("M29.SIYO_KBN =1 AND")
             ' URI_ARA_FL 0 selects sales targets, as in ToMonth_Uri_Mokukin.
             SQL.AppendLine("M93.URI_ARA_FL=0 AND")

@@ -140,6 +140,11 @@ Public Class LU61Tests
     End Sub
 
     <Fact>
+    Public Sub Department_target_covers_every_business_unit_when_none_is_given()
+        Assert.Equal(2000000D, CDec(MokuOfZ061("").Single()("MOKUKIN")))
+    End Sub
+
+    <Fact>
     Public Sub Empty_month_or_date_is_refused()
         Dim ds As New DataSet, msg As String = ""
         Assert.Equal(-255, MDL_LU61_001.ToMonth_Uri_Mokukin("20250399", "", C_JIGYOU, ds, msg))
