@@ -211,12 +211,12 @@ Module MDL_LU61_001
             ' URI_ARA_FL 0 selects sales targets, as in ToMonth_Uri_Mokukin.
             SQL.AppendLine("M93.URI_ARA_FL=0 AND")
             ' Only the budget of the given fiscal period is read.
-            SQL.AppendLine("M93.SETL_YMD ='" & SqlText(PI_Setl_Ymd) & "' AND")
+            SQL.AppendLine("M93.SETL_YMD =@SETL_YMD AND")
             SQL.AppendLine("M93.KAISYA_CD ='" & SqlText(gstrKaiCd) & "'")
             ' With URI_ARA_FL fixed, each department gives one row.
             SQL.AppendLine("GROUP BY JIGYOU_CD ,M29.BUKA_CD,M93.URI_ARA_FL")
 
-            If gcnnMain.ExecuteAdapter(SQL.ToString, PO_ds, "") < 0 Then
+            If gcnnMain.ExecuteAdapter(SQL.ToString, PO_ds, "", {New System.Data.SqlClient.SqlParameter("@SETL_YMD", PI_Setl_Ymd)}) < 0 Then
                 PO_ErrMsg = "予算データの読み込みに失敗しました"
                 Exit Try
             End If
