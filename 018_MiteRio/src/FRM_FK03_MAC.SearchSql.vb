@@ -265,9 +265,9 @@ Partial Public Class FRM_FK03_MAC
             ' 副問合せ
             '------------------------
             strSQL.Length = 0
-            ' A limit of 0 means no TOP clause. When history is included, the limit is applied to
-            ' each part and again to the combined result.
-            If FK01.gunyDEN_SEARCH_TOP = 0 Then
+            ' A limit of 0 means no TOP clause. When history is included, the limit is applied only
+            ' to the combined, sorted result.
+            If FK01.gunyDEN_SEARCH_TOP = 0 OrElse radLogData_Include.Checked Then
                 strSQL.AppendLine("SELECT DISTINCT ")
             Else
                 strSQL.AppendLine("SELECT DISTINCT TOP " & FK01.gunyDEN_SEARCH_TOP & " ")
@@ -362,7 +362,7 @@ Partial Public Class FRM_FK03_MAC
                 ' 削除データも表示する場合のみ
                 '-------------------------------------
                 strSQL.Length = 0
-                If FK01.gunyDEN_SEARCH_TOP = 0 Then
+                If FK01.gunyDEN_SEARCH_TOP = 0 OrElse radLogData_Include.Checked Then
                     strSQL.AppendLine("SELECT DISTINCT ")
                 Else
                     strSQL.AppendLine("SELECT DISTINCT TOP " & FK01.gunyDEN_SEARCH_TOP & " ")
