@@ -228,7 +228,7 @@ Partial Public Class FRM_FK03_MAC
                 ' split on spaces. Each non-empty word becomes its own AND-ed condition, so every
                 ' word must appear in either the name or the spec. For example, "bolt steel" needs
                 ' both words.
-                Dim lstrHinNmLike() As String = Trim(txtHinNm_Like.Text.Replace(Chr(&H8140S), " "c)).Split(" "c)
+                Dim lstrHinNmLike() As String = Trim(txtHinNm_Like.Text.Replace(ChrW(&H3000), " "c)).Split(" "c)
                 For Each strKeyword As String In lstrHinNmLike
                     ' Consecutive spaces produce empty pieces, which are skipped here.
                     If Trim(strKeyword) <> "" Then
@@ -609,7 +609,7 @@ Partial Public Class FRM_FK03_MAC
 
                 '品名(LIKE)
                 If Trim(txtHinNm_Like.Text) <> "" Then
-                    Dim lstrHinNmLike() As String = Trim(txtHinNm_Like.Text.Replace(Chr(&H8140S), " "c)).Split(" "c)
+                    Dim lstrHinNmLike() As String = Trim(txtHinNm_Like.Text.Replace(ChrW(&H3000), " "c)).Split(" "c)
                     For Each strKeyword As String In lstrHinNmLike
                         If Trim(strKeyword) <> "" Then
                             strSQL.AppendLine(" ((LOWER(DR67.HIN_NM1) LIKE LOWER(N'%" & Com06.Com06_ForSql(Trim(strKeyword), False) & "%') COLLATE Japanese_CI_AI ) " _

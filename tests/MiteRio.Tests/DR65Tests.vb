@@ -19,6 +19,7 @@ Public Class DR65Tests
     Private Sub Cleanup()
         FK01.gcnnMain.RunSql("DELETE FROM D65_KAKOU_HD WHERE KAISYA_CD = '0001' AND DATA_NO BETWEEN 996501 AND 996504")
         FK01.gcnnMain.RunSql("DELETE FROM DR65_KAKOU_HD_LOG WHERE KAISYA_CD = '0001' AND DATA_NO BETWEEN 996501 AND 996504")
+        FK01.gcnnMain.RunSql("DELETE FROM D67_KAKOU_BD WHERE KAISYA_CD = '0001' AND DATA_NO BETWEEN 996501 AND 996504")
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -37,32 +38,43 @@ Public Class DR65Tests
         Assert.Empty(lst)
     End Sub
 
-    <Fact>
-    Public Sub Search_with_deleted_slips_and_a_limit_keeps_the_newest_slip()
-        'DR65 と同じ開き方(全て、削除伝票を含める)、上位1件、伝票日付・伝票No順の降順(画面の既定): 最新は後から入った現在の伝票(20240504)
-        FK01.gcnnMain.RunSql("INSERT INTO D65_KAKOU_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, SIRSK_CD, KAKOU_FL) VALUES ('0001', 996504, 996504, '20240504', 'TDR65', 1)")
+    ''' <summary>DR65 と同じ開き方(全て、削除伝票を含める)の加工伝票検索で、条件を入れて検索 SQL を作り、出たデータNoを返す</summary>
+    Private Shared Function SearchDataNos(ByVal PI_SetJoken As Action(Of FRM_FK03_MAC)) As Integer()
         Dim msg As String = ""
         Assert.True(FK01.FK01_GetUnyoInfoComm(msg) = 0, msg)
-        Dim keepTop As Integer = FK01.gunyDEN_SEARCH_TOP
         Dim cond As New FK03Mac.gtypFK03MacInitialCond
         cond.Default_KakouFl = FK03Mac.genmFK03InitialCond_KakouFl.Any
         cond.Default_LogData = FK03Mac.genmFK03MacInitialCond_LogData.Include
+        Using f As New FRM_FK03_MAC(cond)
+            Assert.NotEqual(DialogResult.Abort, f.DialogResult)
+            Assert.True(f.radLogData_Include.Checked)
+            f.txtSirskCd.Text = "TDR65"
+            f.txtDenYmd_Fr.Text = ""
+            PI_SetJoken(f)
+            Dim args() As Object = {"", ""}
+            Assert.True(CInt(f.GetType().GetMethod("MakeSqlRead", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, args)) = 0, CStr(args(1)))
+            Dim ds As New DataSet
+            Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.ExecuteAdapter(CStr(args(0)), ds, ""))
+            Return ds.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) CInt(r("DATA_NO"))).ToArray()
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub Search_with_deleted_slips_and_a_limit_keeps_the_newest_slip()
+        '上位1件、伝票日付・伝票No順の降順(画面の既定): 最新は後から入った現在の伝票(20240504)
+        FK01.gcnnMain.RunSql("INSERT INTO D65_KAKOU_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, SIRSK_CD, KAKOU_FL) VALUES ('0001', 996504, 996504, '20240504', 'TDR65', 1)")
+        Dim keepTop As Integer = FK01.gunyDEN_SEARCH_TOP
         Try
-            FK01.gunyDEN_SEARCH_TOP = 1
-            Using f As New FRM_FK03_MAC(cond)
-                Assert.NotEqual(DialogResult.Abort, f.DialogResult)
-                Assert.True(f.radLogData_Include.Checked)
-                f.txtSirskCd.Text = "TDR65"
-                f.txtDenYmd_Fr.Text = ""
-                Dim args() As Object = {"", ""}
-                Assert.True(CInt(f.GetType().GetMethod("MakeSqlRead", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, args)) = 0, CStr(args(1)))
-                Dim ds As New DataSet
-                Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.ExecuteAdapter(CStr(args(0)), ds, ""))
-                Assert.Equal(New Integer() {996504}, ds.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) CInt(r("DATA_NO"))).ToArray())
-            End Using
+            Assert.Equal(New Integer() {996504}, SearchDataNos(Sub(f) FK01.gunyDEN_SEARCH_TOP = 1))
         Finally
             FK01.gunyDEN_SEARCH_TOP = keepTop
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub Search_by_item_name_words_split_by_a_full_width_space()
+        FK01.gcnnMain.RunSql("INSERT INTO D67_KAKOU_BD (KAISYA_CD, DATA_NO, MEI_SEQ, HIN_CD, HIN_NM1) VALUES ('0001', 996502, 1, 'TDR65H', N'丸鋼 SS400')")
+        Assert.Equal(New Integer() {996502}, SearchDataNos(Sub(f) f.txtHinNm_Like.Text = "SS400" & ChrW(&H3000) & "丸鋼"))
     End Sub
 
 End Class
