@@ -224,7 +224,7 @@ Partial Public Class CutSlipSearchForm
 
         Try
             'バックグラウンドプロセス内で例外が発生し、キャッチされている場合
-            If CInt(e.Result) = -255 Then
+            If CInt(e.Result) = Com01Def.Com01Err.Err Then
 
                 If m_sBgErrMsg <> "" Then
                     sErrMsg = m_sBgErrMsg
