@@ -267,7 +267,7 @@ Partial Public Class FRM_FK03_MAC
         Try
 
             'エラー
-            If CInt(e.Result) = -255 Then
+            If CInt(e.Result) = Com01Def.Com01Err.Err Then
                 If m_sBgErrMsg <> "" Then
                     sErrMsg = m_sBgErrMsg
                 Else

@@ -77,4 +77,62 @@ Public Class DR65Tests
         Assert.Equal(New Integer() {996502}, SearchDataNos(Sub(f) f.txtHinNm_Like.Text = "SS400" & ChrW(&H3000) & "丸鋼"))
     End Sub
 
+    <Fact>
+    Public Sub Search_that_cannot_read_the_database_says_so()
+        Dim msg As String = ""
+        Assert.True(FK01.FK01_GetUnyoInfoComm(msg) = 0, msg)
+        Dim cond As New FK03Mac.gtypFK03MacInitialCond
+        cond.Default_KakouFl = FK03Mac.genmFK03InitialCond_KakouFl.Any
+        cond.Default_LogData = FK03Mac.genmFK03MacInitialCond_LogData.Include
+        Dim keepIni As String = FK01.gstrMyPgIniFullPath
+        Dim keepCnn As Com01 = FK01.gcnnMain
+        Dim texts As New List(Of String)
+        Try
+            FK01.gstrMyPgIniFullPath = IO.Path.Combine(ProgramRunner.RootDir, "Temp", "DR65Test.ini")
+            Using owner As New Form With {.Name = "DR65Test"}, f As New FRM_FK03_MAC(cond), tm As Timer = CloseMessageBoxes(texts)
+                f.Owner = owner
+                f.Show()
+                WaitSearch(f)
+                Assert.Empty(texts)
+                '開いたあとでデータベースに届かなくなり(サーバ停止)、検索(F1)を押す
+                Dim down As New Com01
+                Assert.Equal(0, down.SetConnectionString("127.0.0.1,1", IO.Path.Combine(ProgramRunner.RootDir, "Reg", "MainDB.udl")))
+                FK01.gcnnMain = down
+                f.btnSearch.PerformClick()
+                WaitSearch(f)
+                Assert.Contains("データの読み込みに失敗しました。", texts)
+            End Using
+        Finally
+            FK01.gcnnMain = keepCnn
+            FK01.gstrMyPgIniFullPath = keepIni
+        End Try
+    End Sub
+
+    ''' <summary>背景の検索が終わって画面が戻るまで、画面のメッセージを回す</summary>
+    Private Shared Sub WaitSearch(ByVal f As FRM_FK03_MAC)
+        Dim limit As DateTime = Now.AddSeconds(60)
+        Do While (f.bgwKnsk.IsBusy OrElse Not f.Enabled) AndAlso Now < limit
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>画面が開く MessageBox を閉じ、その文を残す（閉じなければテストが止まる）</summary>
+    Private Shared Function CloseMessageBoxes(ByVal PO_Texts As List(Of String)) As Timer
+        Dim tm As New Timer With {.Interval = 100}
+        AddHandler tm.Tick, Sub()
+                                For Each fm As Form In Application.OpenForms
+                                    If fm.Visible AndAlso fm.GetType().Name.Contains("MessageBox") AndAlso fm.DialogResult = DialogResult.None Then
+                                        Dim fi As Reflection.FieldInfo = fm.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+                                        PO_Texts.Add(If(fi Is Nothing, fm.Text, CStr(fi.GetValue(fm))))
+                                        fm.DialogResult = DialogResult.OK
+                                        Exit For
+                                    End If
+                                Next
+                            End Sub
+        tm.Start()
+        Return tm
+    End Function
+
 End Class
