@@ -150,7 +150,7 @@ Partial Public Class SlipSearchForm
             '品名
             If Trim(Me.txtHinNm_Like.Text) <> "" Then
                 '全角スペースを半角に統一し、半角スペースで区切った各語を検索に使用
-                Dim w_ary() As String = Trim(Me.txtHinNm_Like.Text.Replace(Chr(&H8140S), " "c)).Split(" "c)
+                Dim w_ary() As String = Trim(Me.txtHinNm_Like.Text.Replace(ChrW(&H3000), " "c)).Split(" "c)
                 Dim w_str As String
 
                 For Each w_str In w_ary
@@ -628,7 +628,7 @@ Partial Public Class SlipSearchForm
                 '品名
                 If Trim(Me.txtHinNm_Like.Text) <> "" Then
                     '全角スペースを半角に統一し、半角スペースで区切った各語を検索に使用
-                    Dim w_ary() As String = Trim(Me.txtHinNm_Like.Text.Replace(Chr(&H8140S), " "c)).Split(" "c)
+                    Dim w_ary() As String = Trim(Me.txtHinNm_Like.Text.Replace(ChrW(&H3000), " "c)).Split(" "c)
                     Dim w_str As String
 
                     For Each w_str In w_ary

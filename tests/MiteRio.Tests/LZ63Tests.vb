@@ -21,6 +21,7 @@ Public Class LZ63Tests
         FK01.gcnnMain.RunSql("DELETE FROM D63_CUT WHERE KAISYA_CD = '0001' AND DATA_NO BETWEEN 996311 AND 996313")
         FK01.gcnnMain.RunSql("DELETE FROM C06_DENKU WHERE KAISYA_CD = '0001' AND DENKU_CD = 'Z63'")
         FK01.gcnnMain.RunSql("DELETE FROM D41_NYUSYU_HD WHERE KAISYA_CD = '0001' AND DATA_NO BETWEEN 996321 AND 996323")
+        FK01.gcnnMain.RunSql("DELETE FROM D42_NYUSYU_BD WHERE KAISYA_CD = '0001' AND DATA_NO BETWEEN 996321 AND 996323")
         FK01.gcnnMain.RunSql("DELETE FROM D06_JYU_HD WHERE KAISYA_CD = '0001' AND JDATA_NO BETWEEN 996331 AND 996333")
         FK01.gcnnMain.RunSql("DELETE FROM DR06_JYU_HD_LOG WHERE KAISYA_CD = '0001' AND JDATA_NO BETWEEN 996331 AND 996333")
     End Sub
@@ -126,6 +127,60 @@ Public Class LZ63Tests
             Assert.Equal(New Integer() {996323, 996322, 996321}, SlipLookup.m_SansyoInfo.SelectedRecords.Select(Function(r) r.DATA_NO).ToArray())
         End Using
     End Sub
+
+    <Fact>
+    Public Sub Slip_search_by_item_name_words_split_by_a_full_width_space()
+        '入出庫データ参照(部品 037、DR41 と同じくログデータを含めて開く): 品名に全角スペースで区切った二語を入れて検索
+        FK01.gcnnMain.RunSql("INSERT INTO D41_NYUSYU_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD) VALUES " &
+                             "('0001', 996321, 996321, '20980111'), ('0001', 996322, 996322, '20980112')")
+        FK01.gcnnMain.RunSql("INSERT INTO D42_NYUSYU_BD (KAISYA_CD, DATA_NO, MEI_SEQ, HIN_CD, HIN_NM1) VALUES " &
+                             "('0001', 996321, 1, 'TLZ63H', N'丸鋼 SS400'), ('0001', 996322, 1, 'TLZ63H', N'角鋼 SS400')")
+        Dim texts As New List(Of String)
+        Using layout As New ProgramLayout("LZ63", "切断明細表"), owner As New Form With {.Name = "LZ63Test"},
+              f As New SlipSearchForm(New SlipLookup.gtypFK03NskInitialCond With {.Default_LogData = SlipLookup.genmFK03NskInitialCond_LogData.Include}),
+              tm As Timer = CloseMessageBoxes(texts)
+            owner.Show()
+            f.Show(owner)
+            WaitSearch(f)
+            Assert.True(f.radLogData_Include.Checked)
+            f.txtNshYmd_Fr.Text = "20980111"
+            f.txtNshYmd_To.Text = "20980112"
+            f.txtHinNm_Like.Text = "SS400" & ChrW(&H3000) & "丸鋼"
+            f.btnSearch.PerformClick()
+            WaitSearch(f)
+            Assert.Empty(texts)
+            '両方の語を含む明細の伝票だけが出る
+            Dim ds As DataSet = CType(f.spd1_Main.DataSource, DataSet)
+            Assert.Equal(New Integer() {996321}, ds.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) CInt(r("DATA_NO"))).ToArray())
+        End Using
+    End Sub
+
+    ''' <summary>背景の検索が終わって画面が戻るまで、画面のメッセージを回す</summary>
+    Private Shared Sub WaitSearch(ByVal f As SlipSearchForm)
+        Dim limit As DateTime = Now.AddSeconds(60)
+        Do While (f.bgwKnsk.IsBusy OrElse Not f.Enabled) AndAlso Now < limit
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>画面が開く MessageBox を閉じ、その文を残す（閉じなければテストが止まる）</summary>
+    Private Shared Function CloseMessageBoxes(ByVal PO_Texts As List(Of String)) As Timer
+        Dim tm As New Timer With {.Interval = 100}
+        AddHandler tm.Tick, Sub()
+                                For Each fm As Form In Application.OpenForms
+                                    If fm.Visible AndAlso fm.GetType().Name.Contains("MessageBox") AndAlso fm.DialogResult = DialogResult.None Then
+                                        Dim fi As Reflection.FieldInfo = fm.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+                                        PO_Texts.Add(If(fi Is Nothing, fm.Text, CStr(fi.GetValue(fm))))
+                                        fm.DialogResult = DialogResult.OK
+                                        Exit For
+                                    End If
+                                Next
+                            End Sub
+        tm.Start()
+        Return tm
+    End Function
 
     <Fact>
     Public Sub Order_search_with_log_data_and_a_row_cap_lists_the_newest_orders()
