@@ -235,7 +235,7 @@ Partial Public Class SlipSearchForm
 
         Try
             ' ｴﾗｰ？
-            If CType(e.Result, Integer) = -255 Then
+            If CType(e.Result, Integer) = Com01Def.Com01Err.Err Then
                 If m_sBgErrMsg <> "" Then
                     strErrMsg = m_sBgErrMsg
                 Else

@@ -155,6 +155,30 @@ Public Class LZ63Tests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub Slip_search_that_cannot_read_the_database_says_so()
+        '入出庫データ参照(部品 037): 開いたあとでデータベースに届かなくなり(サーバ停止)、検索(F1)を押す
+        Dim keepCnn As Com01 = FK01.gcnnMain
+        Dim texts As New List(Of String)
+        Try
+            Using layout As New ProgramLayout("LZ63", "切断明細表"), owner As New Form With {.Name = "LZ63Test"},
+                  f As New SlipSearchForm(New SlipLookup.gtypFK03NskInitialCond), tm As Timer = CloseMessageBoxes(texts)
+                owner.Show()
+                f.Show(owner)
+                WaitSearch(f)
+                Assert.Empty(texts)
+                Dim down As New Com01
+                Assert.Equal(0, down.SetConnectionString("127.0.0.1,1", IO.Path.Combine(ProgramRunner.RootDir, "Reg", "MainDB.udl")))
+                FK01.gcnnMain = down
+                f.btnSearch.PerformClick()
+                WaitSearch(f)
+                Assert.Contains("データの読み込みに失敗しました。", texts)
+            End Using
+        Finally
+            FK01.gcnnMain = keepCnn
+        End Try
+    End Sub
+
     ''' <summary>背景の検索が終わって画面が戻るまで、画面のメッセージを回す</summary>
     Private Shared Sub WaitSearch(ByVal f As SlipSearchForm)
         Dim limit As DateTime = Now.AddSeconds(60)
