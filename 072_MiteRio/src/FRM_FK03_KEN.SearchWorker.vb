@@ -118,9 +118,9 @@ Partial Public Class FRM_FK03_KEN
         Dim bDataRead As Boolean = False
         Try
 
-            ' Only -255 is treated as a failure here; Ok, Inv and any other value go on to fill
-            ' the grid from m_ds.
-            If CInt(e.Result) = -255 Then
+            ' Only Err, which DoWork keeps for a failed read or an exception, is treated as a
+            ' failure here; Ok and Inv go on to fill the grid from m_ds.
+            If CInt(e.Result) = Com01Def.Com01Err.Err Then
                 If m_sBgErrMsg <> "" Then
                     errMsg = m_sBgErrMsg
                 Else

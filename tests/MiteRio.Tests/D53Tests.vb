@@ -194,6 +194,59 @@ Public Class D53Tests
         End Using
         Assert.Equal(hd.KENSYU_DATA_NO, FK03Ken.m_SansyoInfo.SelLst(0).KENSYU_DATA_NO)
     End Sub
+
+    <Fact>
+    Public Sub Search_dialog_that_cannot_read_the_database_says_so()
+        '画面の伝票No F4 と同じく検収参照(FRM_FK03_KEN)を開き、そのあとでデータベースに届かなくなり(サーバ停止)、検索(F1)を押す
+        Dim cond As New FK03Ken.gtypFK03KenInitialCond
+        cond.Default_LogData = FK03Ken.genmFK03KenInitialCond_LogData.OutOfUse
+        Dim keepCnn As Com01 = FK01.gcnnMain
+        Dim texts As New List(Of String)
+        Try
+            Using layout As New ProgramLayout("D53", "検収入力"), owner As New Form With {.Name = "D53Test"},
+                  f As New FRM_FK03_KEN(cond), tm As Timer = CloseMessageBoxes(texts)
+                owner.Show()
+                f.Show(owner)
+                WaitSearch(f)
+                Assert.Empty(texts)
+                Dim down As New Com01
+                Assert.Equal(0, down.SetConnectionString("127.0.0.1,1", IO.Path.Combine(ProgramRunner.RootDir, "Reg", "MainDB.udl")))
+                FK01.gcnnMain = down
+                f.btnSearch.PerformClick()
+                WaitSearch(f)
+                Assert.Contains("データの読み込みに失敗しました。", texts)
+            End Using
+        Finally
+            FK01.gcnnMain = keepCnn
+        End Try
+    End Sub
+
+    ''' <summary>背景の検索が終わって画面が戻るまで、画面のメッセージを回す</summary>
+    Private Shared Sub WaitSearch(ByVal f As FRM_FK03_KEN)
+        Dim limit As DateTime = Now.AddSeconds(60)
+        Do While (f.bgwKnsk.IsBusy OrElse Not f.Enabled) AndAlso Now < limit
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>画面が開く MessageBox を閉じ、その文を残す（閉じなければテストが止まる）</summary>
+    Private Shared Function CloseMessageBoxes(ByVal PO_Texts As List(Of String)) As Timer
+        Dim tm As New Timer With {.Interval = 100}
+        AddHandler tm.Tick, Sub()
+                                For Each fm As Form In Application.OpenForms
+                                    If fm.Visible AndAlso fm.GetType().Name.Contains("MessageBox") AndAlso fm.DialogResult = DialogResult.None Then
+                                        Dim fi As Reflection.FieldInfo = fm.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+                                        PO_Texts.Add(If(fi Is Nothing, fm.Text, CStr(fi.GetValue(fm))))
+                                        fm.DialogResult = DialogResult.OK
+                                        Exit For
+                                    End If
+                                Next
+                            End Sub
+        tm.Start()
+        Return tm
+    End Function
     <Fact>
     Public Sub Reading_a_slip_leaves_out_the_service_lines_of_another_company_with_the_same_data_number()
         'データ番号は会社ごとに振られるので、別会社(9999)にも同じ番号の検収伝票と整備詳細がありうる
