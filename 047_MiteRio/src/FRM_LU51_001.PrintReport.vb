@@ -74,9 +74,11 @@ Partial Public Class FRM_LU51_001
             ' stay equal or GetDocument will not find the report.
             Try
                 frmPre.SetDocument(Me.XlsxReport1.GetDocument("受注No別原価表"))
-                ' With preview off the dialog is never shown; the form is disposed either way.
+                ' With preview off the report goes straight to the printer; the form is disposed either way.
                 If Me.chkPreview.Checked = True Then
                     frmPre.ShowDialog(Me)
+                Else
+                    frmPre.PrintDirect()
                 End If
             Finally
                 frmPre.Dispose()

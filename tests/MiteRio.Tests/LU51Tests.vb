@@ -149,4 +149,15 @@ Public Class LU51Tests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub F10_with_the_preview_box_cleared_prints_the_report()
+        Using frm As New FRM_LU51_001
+            Search(frm, frm.radJyuNoGokei)
+            frm.chkPreview.Checked = False
+            Dim jobs As Integer = ReportOutput.PrintJobCount()
+            GetType(FRM_LU51_001).GetMethod("SubF10Syori", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(frm, Nothing)
+            Assert.True(ReportOutput.WaitPrintJob(jobs))
+        End Using
+    End Sub
+
 End Class
