@@ -388,7 +388,7 @@ Partial Class FRM_LZ11_001
         Me.txtLotNo_Aimai.HighlightText = True
         Me.txtLotNo_Aimai.ImeMode = System.Windows.Forms.ImeMode.Off
         Me.txtLotNo_Aimai.Location = New System.Drawing.Point(96, 154)
-        Me.txtLotNo_Aimai.MaxLength = C_DSN_COLS_LOT_SUNPOU_3
+        Me.txtLotNo_Aimai.MaxLength = 12
         Me.txtLotNo_Aimai.MaxLengthUnit = CType(1, GrapeCity.Win.Editors.LengthUnit)
         Me.txtLotNo_Aimai.Name = "txtLotNo_Aimai"
         Me.txtLotNo_Aimai.Size = New System.Drawing.Size(99, 19)
