@@ -115,10 +115,12 @@ Partial Public Class OrderInputForm
                     '売上単価を税込単価として単価(売上)を計算
                     AutoCalc_TankaUti(WW_UriKin, WW_TANKA_UTI_TEKI, m_Toksk.KNG_HSU_FL, WW_UriKin)
                 End If
+            Else
+                WW_UriKin = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(34).Dan, m_SpdInfo.Fld(34).Retu)
             End If
             ' The sign comes only from the slip type's TANKA_FUGO, whatever sign the lookup
             ' returned. With TANKA_FUGO -1, both 1200 and -1200 give -1200. For slip codes other
-            ' than "410" and "420", WW_UriKin is still 0 here, so Fld(34) is set to 0.
+            ' than "410" and "420", the price already in Fld(34) is kept.
             WW_UriKin = System.Math.Abs(WW_UriKin) * m_DenkuJyu(lngJyuren).TANKA_FUGO
             SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(34).Dan, m_SpdInfo.Fld(34).Retu, WW_UriKin, False)
             SpdInput_On_Tanka(PI_FirstRow, True)

@@ -294,6 +294,31 @@ Public Class D06JobTests
     End Sub
 
     <Fact>
+    Public Sub A_size_change_keeps_the_price_of_an_expense_line()
+        Using f As Form = New OrderInputForm()
+            f.Show()
+            Dim tokskBox As Object = FieldOf(f, "txtTokskCd")
+            CallByName(tokskBox, "Text", CallType.Let, "TD06J")
+            CallByName(tokskBox, "Modified", CallType.Let, True)
+            CallForm(f, "txtTokskCd_Validating", tokskBox, New CancelEventArgs())
+            CallForm(f, "SubModeAdd_2")
+            Assert.Equal(0, FK02.FK02_Search_Hin("TD06JA", False, FK02.FK02Siyokbn.SiyoOn, "", "", "", 0, 0, 0, 0, 0, 0, 0))
+            SetCell(f, 0, 4, "TD06JA")
+            CallForm(f, "SpdInput_On_HinCd_Input", 0, FK02.gusrFK02_Hin, True)
+            SetCell(f, 0, 47, "413")   '伝区: 掛受注経費
+            CallForm(f, "SpdInput_On_Denku", 0, True)
+            SetCell(f, 0, 20, 10D)
+            CallForm(f, "SpdInput_On_Insu", 0, True)
+            SetCell(f, 0, 34, 100D)
+            CallForm(f, "SpdInput_On_Tanka", 0, True)
+            SetCell(f, 0, 7, 5D)   '寸法
+            CallForm(f, "SpdInput_On_Sunpou", 0, True, False)
+            Assert.Equal(100D, GetCellDec(f, 0, 34))
+            Assert.Equal(1000D, GetCellDec(f, 0, 35))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Slip_without_customer_is_refused()
         Using f As Form = New OrderInputForm()
             f.Show()
