@@ -110,6 +110,7 @@ Partial Public Class CLS_D11_Uri
                             '---------------------------------------------------------------------------------------
                             '【既に請求処理済みの伝票でも更新処理は可能】
                             '---------------------------------------------------------------------------------------
+                            w_Ret = UpdateOneDenpyo(PI_HdList(ii), PI_MntYmd, False, PI_HdList(ii).KEIJO_FL, PI_HdList(ii).SIME_YMD, PO_ErrMsg, PI_AutoUpdate_JyuSyukkaFl)
 
                             If w_Ret = -150 OrElse w_Ret = -100 Then
                                 WriteFromList_test = w_Ret
