@@ -129,7 +129,7 @@ Partial Public Class FRM_D31_001
 				Sunpou_4 = SpdComm.GetCellValue_Decimal(spd1_Main, R + m_SpdInfo.Fld(fldId.SUNPOU_4).Dan, m_SpdInfo.Fld(fldId.SUNPOU_4).Retu)
 				Sir_Insu = SpdComm.GetCellValue_Decimal(spd1_Main, R + m_SpdInfo.Fld(fldId.INSU).Dan, m_SpdInfo.Fld(fldId.INSU).Retu)
 				Sir_Jur = SpdComm.GetCellValue_Decimal(spd1_Main, R + m_SpdInfo.Fld(fldId.JUR).Dan, m_SpdInfo.Fld(fldId.JUR).Retu)
-				stNoukiYmd = SpdComm.GetCellValue_Date(spd1_Main, R + m_SpdInfo.Fld(fldId.HMeiNoukiYmd).Dan, m_SpdInfo.Fld(fldId.HMeiNoukiYmd).Retu)
+				stNoukiYmd = Replace(SpdComm.GetCellValue_Date(spd1_Main, R + m_SpdInfo.Fld(fldId.HMeiNoukiYmd).Dan, m_SpdInfo.Fld(fldId.HMeiNoukiYmd).Retu), "/", "")   'yyyyMMdd (the cell reads as yyyy/MM/dd)
 				Htu_Insu = SpdComm.GetCellValue_Decimal(spd1_Main, R + m_SpdInfo.Fld(fldId.HtuInsu).Dan, m_SpdInfo.Fld(fldId.HtuInsu).Retu)
 				Htu_Jur = SpdComm.GetCellValue_Decimal(spd1_Main, R + m_SpdInfo.Fld(fldId.HtuJur).Dan, m_SpdInfo.Fld(fldId.HtuJur).Retu)
 				SirSetuSuuryou_FL = SpdComm.GetCellValue_Integer(spd1_Main, R + m_SpdInfo.Fld(fldId.NyuukaCnt_Other).Dan, m_SpdInfo.Fld(fldId.NyuukaCnt_Other).Retu)

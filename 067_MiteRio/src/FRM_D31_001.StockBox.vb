@@ -102,7 +102,7 @@ Partial Public Class FRM_D31_001
                 decSunpou_2 = SpdComm.GetCellValue_Decimal(spd1_Main, (i + m_SpdInfo.Fld(21).Dan), m_SpdInfo.Fld(21).Retu)
 
                 '年月日
-                strNyuuSyukoYmd = SpdComm.GetCellValue_Date(spd1_Main, (i + m_SpdInfo.Fld(60).Dan), m_SpdInfo.Fld(60).Retu)
+                strNyuuSyukoYmd = Replace(SpdComm.GetCellValue_Date(spd1_Main, (i + m_SpdInfo.Fld(60).Dan), m_SpdInfo.Fld(60).Retu), "/", "")   'yyyyMMdd (the cell reads as yyyy/MM/dd)
 
                 '入荷数量
                 decNyuukaSur = SpdComm.GetCellValue_Decimal(spd1_Main, (i + m_SpdInfo.Fld(61).Dan), m_SpdInfo.Fld(61).Retu)

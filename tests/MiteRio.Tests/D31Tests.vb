@@ -322,6 +322,32 @@ Public Class D31Tests
     End Sub
 
     <Fact>
+    Public Sub An_order_line_due_today_counts_in_the_order_remainder_of_the_stock_box()
+        '発注から取り込んだ明細 (発注 10、今回仕入 3、納期 今日) → 在庫参照の発注残 7 (GetMeisaiSirSurHtuZanSur / GetMeisaiHtuZanSur2)
+        PrepareForm()
+        Using f As New FRM_D31_001()
+            f.Show()
+            f.txtSirskCd.Text = C_SIRSK
+            f.txtSirskCd.Modified = True
+            CallForm(f, "txtSirskCd_Validating", f.txtSirskCd, New CancelEventArgs())
+            CallForm(f, "SubModeAdd_2")
+            Dim bd As New CLS_D31_Sir.gtypSirBd
+            bd.Initialize()
+            bd.LINE_NO = 1 : bd.MEI_SEQ = 1 : bd.DENKU_CD = "110" : bd.SOUKO_CD = "TD31" : bd.HIN_CD = "TD31HINA"
+            bd.HDATA_NO = 1 : bd.HMEI_SEQ = 1 : bd.HMeiNoukiYmd = FK01.gcnnMain.GetSvrTime(True) : bd.HtuInsu = 10 : bd.INSU = 3
+            Dim a() As Object = {New List(Of CLS_D31_Sir.gtypSirBd) From {bd}, ""}
+            Assert.True(CInt(CallForm(f, "SetSpdFromList", a)) = 0, CStr(a(1)))
+            Dim c() As Object = {"TD31", "TD31HINA", Nothing, New List(Of FK13.gtypFK13JogaiMeisai), New List(Of FK13.gtypFK13JogaiMeisai), ""}
+            Assert.True(CInt(CallForm(f, "GetMeisaiSirSurHtuZanSur", c)) = 0, CStr(c(5)))
+            Assert.Single(CType(c(4), List(Of FK13.gtypFK13JogaiMeisai)))
+            Assert.Equal(7D, CDec(CType(c(2), DataTable).Rows(0)("SUM_SOU_HTU_INSU")))
+            Dim h() As Object = {"TD31", "TD31HINA", 0D, 0D, 0D, 0D, "", 0D, 0D, New List(Of FK11.gtypFK11JogaiMeisai), ""}
+            Assert.True(CInt(CallForm(f, "GetMeisaiHtuZanSur2", h)) = 0, CStr(h(10)))
+            Assert.Equal(7D, CDec(h(7)))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub The_sale_price_falls_back_to_the_item_master_when_no_shape_price_row_matches()
         '売上単価 (FK08.GetUriTnk): 鋼種形状単価も品番別単価も無い商品は、商品マスタの標準売上単価になる
         FK01.gcnnMain.RunSql("UPDATE M52_HIN SET SUR_HURI_TNK_NUKI = 500 WHERE KAISYA_CD = '0001' AND HIN_CD = 'TD31HINA'")
