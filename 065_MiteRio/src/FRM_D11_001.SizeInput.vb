@@ -183,7 +183,7 @@ Partial Public Class FRM_D11_001
 
 
             ' The selling price is looked up only for these four data kind codes. For any other
-            ' code nTANKA keeps its Decimal default of 0 when the sign is applied below.
+            ' code the price already in Fld(35) is kept.
             If sDENKU_CD = "510" OrElse sDENKU_CD = "520" _
                 OrElse sDENKU_CD = "511" OrElse sDENKU_CD = "521" Then
                 '売上単価
@@ -203,6 +203,8 @@ Partial Public Class FRM_D11_001
 
                 End If
 
+            Else
+                nTANKA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(35).Dan, m_SpdInfo.Fld(35).Retu)
             End If
 
             ' The sign always comes from the data kind table, whatever sign the lookup returned.

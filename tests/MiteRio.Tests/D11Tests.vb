@@ -125,6 +125,7 @@ Public Class D11Tests
     Private Const FLD_HIN_CD As Integer = 7
     Private Const FLD_SOUKO_CD As Integer = 9
     Private Const FLD_SOUKO_RM As Integer = 10
+    Private Const FLD_SUNPOU_1 As Integer = 12
     Private Const FLD_INSU As Integer = 25
     Private Const FLD_TANKA As Integer = 35
     Private Const FLD_KIN As Integer = 36
@@ -423,6 +424,21 @@ Public Class D11Tests
             Assert.Equal(ModeOf(f, "Add_2"), FieldOf(f, "m_Mode"))
             Assert.Equal("520", GetCellStr(f, 0, FLD_DENKU_CD))
             Assert.Equal("520", GetCellStr(f, 3, FLD_DENKU_CD))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Screen_keeps_the_price_of_an_expense_line_when_its_size_changes()
+        Using dlg As New Dialogs(), f As Form = NewForm()
+            EnterCustomer(f)
+            TypeCell(f, 0, FLD_HIN_CD, "TD11HINA")
+            Dim denku As GrapeCity.Win.Editors.GcComboBox = CType(GoToCell(f, 0, FLD_DENKU_RM), GrapeCity.Win.Editors.GcComboBox)
+            denku.SelectedItem = denku.Items.Cast(Of GrapeCity.Win.Editors.ListItem)().First(Function(i) CStr(i.Tag) = "513")   '掛売上経費
+            PressKey(denku, Keys.Enter)
+            TypeCell(f, 0, FLD_INSU, "10")
+            TypeCell(f, 0, FLD_TANKA, "100")
+            TypeCell(f, 0, FLD_SUNPOU_1, "5")
+            Assert.Equal("100", GetCellStr(f, 0, FLD_TANKA))
         End Using
     End Sub
 End Class
