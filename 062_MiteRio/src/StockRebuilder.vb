@@ -926,13 +926,13 @@ Module StockRebuilder
             cSql.AppendLine("R31.LOT_NO, ")
             cSql.AppendLine("R31.LOT_RENBAN ")
             cSql.AppendLine(") AS A ")
-            ' Lot attributes come from any R31 row of this company with the same LOT_RENBAN and a
-            ' non-blank LOT_IN_YMD, whatever its date. If several rows match, the lot total is
-            ' repeated once per match. If none match, the attribute columns are NULL, and CStr or
-            ' CDec on them in SetZaiko_LOT throws, which ends that step through its Catch.
+            ' Lot attributes come from the lot's own R33_LOT row (one per LOT_RENBAN) with a
+            ' non-blank LOT_IN_YMD, whatever its date. If none match, the attribute columns are
+            ' NULL, and CStr or CDec on them in SetZaiko_LOT throws, which ends that step through
+            ' its Catch.
             cSql.AppendLine("LEFT JOIN  ")
             cSql.AppendLine("( ")
-            cSql.AppendLine("SELECT * FROM R31_SOUKO_HIN AS R31 WHERE LOT_IN_YMD <> '' AND KAISYA_CD ='" & gstrKaiCd & "' ")
+            cSql.AppendLine("SELECT * FROM R33_LOT AS R33 WHERE LOT_IN_YMD <> '' AND KAISYA_CD ='" & gstrKaiCd & "' ")
             cSql.AppendLine(") AS S ON ")
             cSql.AppendLine("A.LOT_RENBAN = S.LOT_RENBAN ")
 

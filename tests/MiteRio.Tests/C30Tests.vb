@@ -79,4 +79,34 @@ Public Class C30Tests
         Assert.Equal(1, Count("SELECT COUNT(*) FROM R21_SIRSHA WHERE KAISYA_CD = '0001' AND DATA_NO = 990321 AND DEN_BNR_CD = '1'"))
     End Sub
 
+    <Fact>
+    Public Sub Stock_rebuild_writes_one_balance_row_per_lot_and_warehouse()
+        '在庫再作成はその会社の在庫全体を書き換えるので、試験用の会社で行う
+        Dim kaiSave As String = FK01.gstrKaiCd, ymdSave As String = FK01.gunyZAIKO_KAISI_YMD
+        FK01.gstrKaiCd = "T930"
+        Try
+            Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.RunSql("INSERT INTO C02_HANB_NDO (KAISYA_CD, SETL_YMD, FROM_YMD, TO_YMD) SELECT 'T930', SETL_YMD, FROM_YMD, TO_YMD FROM C02_HANB_NDO WHERE KAISYA_CD = '0001'"))
+            Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.RunSql("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, LOT_FL, TANA_HOU) VALUES ('T930', 'TC30LOT', 1, 21)"))
+            Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.RunSql("INSERT INTO R33_LOT (KAISYA_CD, LOT_RENBAN, LOT_NO, LOT_IN_YMD, G_TANKA_KBN, KIKAKU) VALUES ('T930', 990331, 'L1', '20250105', 'P', 'K1')"))
+            'ロットの入庫(倉庫 T1 に 10)と、倉庫 T2 への移動 4
+            Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.RunSql("INSERT INTO R31_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD, LOT_RENBAN, LOT_NO, DEN_YMD, INOUT_YMD, DEN_BNR_CD, DATA_NO, MEI_SEQ, DENKU_CD, SUR) VALUES " &
+                                 "('T930', 'T1', 'TC30LOT', 990331, 'L1', '20250105', '20250105', '1', 990331, 1, '110', 10), " &
+                                 "('T930', 'T1', 'TC30LOT', 990331, 'L1', '20250110', '20250110', '8', 990332, 1, 'K01', -4), " &
+                                 "('T930', 'T2', 'TC30LOT', 990331, 'L1', '20250110', '20250110', '8', 990332, 2, 'K01', 4)"))
+            Dim msg As String = ""
+            FK01.gunyZAIKO_KAISI_YMD = "20250101"
+            Assert.True(StockRebuilder.SetZaikoZan(msg) = 0, msg)
+            Dim w As String = " FROM R31_SOUKO_HIN WHERE KAISYA_CD = 'T930' AND DATA_NO = 0 AND LOT_RENBAN = 990331"
+            Assert.Equal(2, Count("SELECT COUNT(*)" & w))
+            Assert.Equal(6, Count("SELECT CAST(SUR AS int)" & w & " AND SOUKO_CD = 'T1'"))
+            Assert.Equal(4, Count("SELECT CAST(SUR AS int)" & w & " AND SOUKO_CD = 'T2'"))
+        Finally
+            FK01.gstrKaiCd = kaiSave
+            FK01.gunyZAIKO_KAISI_YMD = ymdSave
+            For Each t As String In {"C02_HANB_NDO", "M52_HIN", "R33_LOT", "R31_SOUKO_HIN", "WC30_ZAIKO"}
+                FK01.gcnnMain.RunSql("DELETE FROM " & t & " WHERE KAISYA_CD = 'T930'")
+            Next
+        End Try
+    End Sub
+
 End Class
