@@ -1024,7 +1024,7 @@ Module StockRebuilder
             ' The delete matches the marker values written below (DATA_NO 0, blank DENKU_CD).
             ' SetZaiko_LOT writes the same markers and has no delete of its own, so it has to run
             ' after this method.
-            cSql.AppendLine("DELETE FROM R31_SOUKO_HIN WHERE DEN_BNR_CD = 0 AND DATA_NO = 0 AND DENKU_CD ='' AND " & " KAISYA_CD ='" & gstrKaiCd & "'")
+            cSql.AppendLine("DELETE FROM R31_SOUKO_HIN WHERE DEN_BNR_CD = '' AND DATA_NO = 0 AND DENKU_CD ='' AND " & " KAISYA_CD ='" & gstrKaiCd & "'")
 
             intRtn = gcnnMain.RunSql(cSql.ToString(), R31_iRecCnt)
             If intRtn < Com01Def.Com01Err.Ok Then

@@ -80,7 +80,7 @@ Public Class C30Tests
     End Sub
 
     <Fact>
-    Public Sub Stock_rebuild_writes_one_balance_row_per_lot_and_warehouse()
+    Public Sub Stock_rebuild_keeps_one_balance_row_per_lot_and_warehouse_on_a_second_run()
         '在庫再作成はその会社の在庫全体を書き換えるので、試験用の会社で行う
         Dim kaiSave As String = FK01.gstrKaiCd, ymdSave As String = FK01.gunyZAIKO_KAISI_YMD
         FK01.gstrKaiCd = "T930"
@@ -95,6 +95,10 @@ Public Class C30Tests
                                  "('T930', 'T2', 'TC30LOT', 990331, 'L1', '20250110', '20250110', '8', 990332, 2, 'K01', 4)"))
             Dim msg As String = ""
             FK01.gunyZAIKO_KAISI_YMD = "20250101"
+            Assert.True(StockRebuilder.SetZaikoZan(msg) = 0, msg)
+            '次の回は前回の残高(開始日 = 前回の基準日)から
+            FK01.gunyZAIKO_KAISI_YMD = "20250131"
+            Type.GetType("MiteRio.MDL_Main, FkHb_C30", True).GetField("m_DelSetlYmd").SetValue(Nothing, "20250228")
             Assert.True(StockRebuilder.SetZaikoZan(msg) = 0, msg)
             Dim w As String = " FROM R31_SOUKO_HIN WHERE KAISYA_CD = 'T930' AND DATA_NO = 0 AND LOT_RENBAN = 990331"
             Assert.Equal(2, Count("SELECT COUNT(*)" & w))
