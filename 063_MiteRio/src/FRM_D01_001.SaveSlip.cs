@@ -370,7 +370,7 @@ namespace MiteRio
                     withBlock.NOUNYU_KIGEN = txtNounyuKigenNm.Text;
                     withBlock.YUKO_KIGEN = txtYukoKigenNm.Text;
                     withBlock.MEMO = m_Target.MEMO;
-                    if (m_Target.MIT_STATE == FKDef.genmMitState.Sittyu)
+                    if (m_MitOld.DENHA_FL == 1)
                     {
                         withBlock.DENHA_FL = 1;
                     }

@@ -350,6 +350,25 @@ Public Class D01Tests
             f.Close()
         End Using
     End Sub
+
+    <Fact>
+    Public Sub Form_keeps_the_issued_flag_of_a_quotation_it_saves()
+        Dim msg As String = "", wrn As String = ""
+        Dim hd As CLS_D01_Mit.gtypMitHd = NewSlip("T01P", 1000D)
+        hd.TOKSK_NM1 = "テスト得意先"
+        Assert.True(m_cls.InsertOneDenpyo(hd, FK01.gcnnMain.GetSvrTime(False), True, msg, wrn) = 0, msg)
+        '見積書を発行済み(DL01 と同じく DENHA_FL = 1)
+        FK01.gcnnMain.RunSql("UPDATE D01_MIT_HD SET DENHA_FL = 1 WHERE KAISYA_CD = '0001' AND MDATA_NO = " & hd.MDATA_NO)
+        Dim msgs As New List(Of String)
+        Using tm As Timer = CloseMessageBoxes(msgs), f As New FRM_D01_001()
+            f.Show()
+            OpenMit(f, "Edit_1", "Edit_2", CStr(Scalar("SELECT MIT_NO FROM D01_MIT_HD WHERE KAISYA_CD = '0001' AND MDATA_NO = " & hd.MDATA_NO)).Trim())
+            Assert.Equal("Ok ", Kousin(f, "SubDataUpdate"))
+            Assert.Empty(msgs)
+            f.Close()
+        End Using
+        Assert.Equal(1, CInt(Scalar("SELECT DENHA_FL FROM D01_MIT_HD WHERE KAISYA_CD = '0001' AND MDATA_NO = " & hd.MDATA_NO)))
+    End Sub
 #End Region
 
 End Class
