@@ -449,7 +449,7 @@ Partial Public Class StockEntryForm
                         resRow("SUM_New_JUR") = dt.Compute("SUM(New_JUR)", strFilter)
                     Next
 
-                    ' PO_dt is set only in new and copy modes; any other mode returns 0 with PO_dt
+                    ' PO_dt is set only in new and update modes; any other mode returns 0 with PO_dt
                     ' left as Nothing.
                     PO_dt = resDT
             End Select
