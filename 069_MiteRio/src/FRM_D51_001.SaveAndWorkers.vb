@@ -391,13 +391,14 @@ PROC_EXIT:
                     .G_TANKA_KBN = m_Meisai(i).Hin_G_TANKA_KBN
                     ' JurSur items store no unit weight and Coil and FlatBar keep the stored one.
                     ' All other shapes are recomputed from dimensions, specific gravity and lot
-                    ' data.
+                    ' data, or keep the stored one where AutoCalc_TaniJur keeps what it is given.
                     Select Case m_Meisai(i).Kei_JUR_KEI_FL
                         Case FKDef.genmJurKeiFl.JurSur
                             .TANI_JUR = 0
                         Case FKDef.genmJurKeiFl.Coil, FKDef.genmJurKeiFl.FlatBar
                             .TANI_JUR = m_Meisai(i).TANI_JUR
                         Case Else       '上記以外
+                            wJur = m_Meisai(i).TANI_JUR
                             Call AutoCalc_TaniJur(m_Meisai(i).SUNPOU_1, _
                                                      m_Meisai(i).SUNPOU_2, _
                                                      m_Meisai(i).SUNPOU_3, _

@@ -168,6 +168,40 @@ Public Class D51Tests
     End Sub
 
     <Fact>
+    Public Sub Saved_difference_line_keeps_the_unit_weight_of_the_item()
+        '丸め計算方式は開始データのまま（JIS ではない）: 管の商品Ａの単位重量 2.5 が差異伝票の明細にも入る
+        Seed("INSERT INTO M12_KEIJOU (KAISYA_CD, KEIJOU_CD, KEIJOU_NM, JUR_KEI_FL) VALUES ('0001', 'Z51', N'テスト管', 1)")
+        Seed("UPDATE M52_HIN SET KEIJOU_CD = 'Z51', TANI_JUR = 2.5 WHERE KAISYA_CD = '0001' AND HIN_CD = 'TD51A'")
+        Using f As New FRM_D51_001()
+            f.Show()
+            f.txtSoukoCd.Text = "Z51"
+            f.txtDenYmd.Text = "20260131"
+            f.txtDenNo.Text = "995101"
+            f.radLotFl_Normal.Checked = True
+            Assert.Equal(0, FK02.FK02_Search_Souko("Z51", False, FK02.FK02Siyokbn.SiyoAll, ""))
+            f.GetType().GetField("m_Souko", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(f, FK02.gusrFK02_Souko)
+
+            CallForm(f, "HensuuClear_On_DataInput", New Object() {})
+            Dim msg() As Object = {""}
+            Assert.True(CInt(CallForm(f, "GetMeisaiData", msg)) = 0, CStr(msg(0)))
+            Dim args() As Object = {FieldOf(f, "m_Meisai"), ""}
+            Assert.True(CInt(CallForm(f, "SetSpdFromList", args)) = 0, CStr(args(1)))
+
+            Dim spdInfo As Object = FieldOf(f, "m_SpdInfo")
+            Dim tana As Object = CType(spdInfo.GetType().GetField("Fld").GetValue(spdInfo), Array).GetValue(12)
+            SpdComm.SetCellValue_Decimal(f.spd1_Main, CInt(tana.GetType().GetField("Dan").GetValue(tana)), CInt(tana.GetType().GetField("Retu").GetValue(tana)), 9D)
+            CallForm(f, "SpdInput_On_TanaSur", New Object() {0})
+
+            For Each step1 As String In New String() {"ReadSpdToMeisaiList", "ReadHdControlsToStruct", "MakeBdList"}
+                msg = New Object() {""}
+                Assert.True(CInt(CallForm(f, step1, msg)) = 0, step1 & ": " & CStr(msg(0)))
+            Next
+            Dim hd As CLS_D41_Nsk.gtypNskHd = CType(FieldOf(f, "m_NskNew"), CLS_D41_Nsk.gtypNskHd)
+            Assert.Equal(2.5D, hd.Bd(0).TANI_JUR)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Import_file_registers_the_differences_as_one_slip()
         '棚卸インポート（FRM_D51_002.TanaImport）: 商品コード, 寸法1-4, 員数, 重量, LOTNo, LOT連番, 金額 のタブ区切り
         Dim file As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "D51Tests_tana.txt")
