@@ -510,14 +510,14 @@ Partial Public Class FRM_D53_001
                         strHinCd = m_KensyuNew.HANBAI_2_HIN_CD
                         curSuryo = m_KensyuNew.HANBAI_2_SUR
                         PO_FocusCtl = txtHanbai2HinCd
-                        If m_TargetHanbai.Hanbai1_ZaikoYouhi = genmZaikoYouhi.NotNeed Then Continue For
+                        If m_TargetHanbai.Hanbai2_ZaikoYouhi = genmZaikoYouhi.NotNeed Then Continue For
                         If curSuryo = 0 Then Continue For
                         If strHinCd = "" Then Continue For
                     Case 2
                         strHinCd = m_KensyuNew.HANBAI_3_HIN_CD
                         curSuryo = m_KensyuNew.HANBAI_3_SUR
                         PO_FocusCtl = txtHanbai3HinCd
-                        If m_TargetHanbai.Hanbai1_ZaikoYouhi = genmZaikoYouhi.NotNeed Then Continue For
+                        If m_TargetHanbai.Hanbai3_ZaikoYouhi = genmZaikoYouhi.NotNeed Then Continue For
                         If curSuryo = 0 Then Continue For
                         If strHinCd = "" Then Continue For
                 End Select

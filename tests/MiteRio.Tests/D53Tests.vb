@@ -346,4 +346,58 @@ Public Class D53Tests
         End While
         Assert.Equal(before + 1, IO.Directory.GetFiles(printDir).Length)
     End Sub
+
+    Private Const C_FLAGS As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+
+    ''' <summary>整備商品を置いて検収入力画面を開き、PI_Body を呼ぶ</summary>
+    Private Sub WithForm(ByVal PI_Body As Action(Of FRM_D53_001))
+        FK01.gcnnMain.RunSql("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_SYU_CD) VALUES ('0001', 'TD53SEIBI', N'テスト整備', 'T53')")
+        Dim keep As String = FK01.gstrSEIBI_HIN_CD
+        Dim texts As New List(Of String)
+        Try
+            FK01.gstrSEIBI_HIN_CD = "TD53SEIBI"
+            Using tm As Timer = CloseMessageBoxes(texts), f As New FRM_D53_001()
+                f.Show()
+                PI_Body(f)
+            End Using
+        Finally
+            FK01.gstrSEIBI_HIN_CD = keep
+        End Try
+    End Sub
+
+    ''' <summary>画面の構造体 PI_Field の項目(名前と値の組)を書き換える</summary>
+    Private Shared Sub SetStruct(ByVal f As Form, ByVal PI_Field As String, ParamArray PI_NameVal() As Object)
+        Dim fi As Reflection.FieldInfo = f.GetType().GetField(PI_Field, C_FLAGS)
+        Dim v As ValueType = CType(fi.GetValue(f), ValueType)
+        For i As Integer = 0 To PI_NameVal.Length - 1 Step 2
+            v.GetType().GetField(CStr(PI_NameVal(i))).SetValue(v, PI_NameVal(i + 1))
+        Next
+        fi.SetValue(f, v)
+    End Sub
+
+    Private Shared Function Ctl(ByVal f As Form, ByVal PI_Name As String) As Control
+        Return CType(If(f.GetType().GetField(PI_Name, C_FLAGS), f.GetType().GetField("_" & PI_Name, C_FLAGS)).GetValue(f), Control)
+    End Function
+
+    <Fact>
+    Public Sub Saving_checks_the_stock_of_sales_item_2_when_sales_item_1_needs_none()
+        '販売①は在庫不要の商品、販売②は在庫を要する商品を倉庫の在庫より多く 5 個: 在庫チェック(エラー)は販売②で止まる
+        Dim keep As FKDef.genmCheck3Type = FK01.gunyCHECK_ZAIKO
+        Try
+            FK01.gunyCHECK_ZAIKO = FKDef.genmCheck3Type.Err
+            WithForm(Sub(f)
+                         Ctl(f, "txtSoukoCd").Text = "TD53"
+                         SetStruct(f, "m_KensyuNew", "HANBAI_1_HIN_CD", "TD53HINA", "HANBAI_1_SUR", 1D, "HANBAI_2_HIN_CD", "TD53HINB", "HANBAI_2_SUR", 5D)
+                         SetStruct(f, "m_TargetHanbai", "Hanbai1_ZaikoYouhi", FKDef.genmZaikoYouhi.NotNeed, "Hanbai2_ZaikoYouhi", FKDef.genmZaikoYouhi.Need)
+                         SetStruct(f, "m_KjnDate", "ZaikoKjnYmd", m_Ymd)
+                         Dim fi As Reflection.FieldInfo = f.GetType().GetField("m_ZaikoChecked", C_FLAGS)
+                         fi.SetValue(f, Array.CreateInstance(fi.FieldType.GetElementType(), 1))
+                         Dim args() As Object = {Nothing, -1, -1, ""}
+                         Assert.Equal(-255, CInt(f.GetType().GetMethod("Souko_ZaikoCheck", C_FLAGS).Invoke(f, args)))
+                         Assert.Contains("TD53HINB", CStr(args(3)))
+                     End Sub)
+        Finally
+            FK01.gunyCHECK_ZAIKO = keep
+        End Try
+    End Sub
 End Class
