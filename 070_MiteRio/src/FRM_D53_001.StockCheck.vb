@@ -642,6 +642,7 @@ Partial Public Class FRM_D53_001
                                 PO_ErrRow = m_KensyuNew.Bd(wi).nRowPos + .Dan
                                 PO_ErrCol = m_SpdInfo.Fld(fldId.KIKAKU).Retu
                             End With
+                            Exit Try
                         End If
                         '変更日が配達日より前の日付で
                         'リース止日(検収)が開始日以降の場合

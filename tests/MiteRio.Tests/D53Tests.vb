@@ -400,4 +400,26 @@ Public Class D53Tests
             FK01.gunyCHECK_ZAIKO = keep
         End Try
     End Sub
+
+    <Fact>
+    Public Sub A_return_dated_before_the_shipments_delivery_is_not_allocated()
+        '品A の出荷は配達日が返却日より後: 返却引当リストは作られず、エラーになる
+        FK01.gcnnMain.RunSql("UPDATE D08_SYUKKA SET HAIT_YMD = '20991231' WHERE KAISYA_CD = '0001' AND SYUKKA_DATA_NO = 997301")
+        WithForm(Sub(f)
+                     Ctl(f, "txtTokskCd").Text = C_TOK
+                     Ctl(f, "txtGenbaCd").Text = C_GEN
+                     Dim fi As Reflection.FieldInfo = f.GetType().GetField("m_KensyuNew", C_FLAGS)
+                     Dim hd As CLS_D53_Kensyu.gtypKensyuHd = CType(fi.GetValue(f), CLS_D53_Kensyu.gtypKensyuHd)
+                     hd.Initialize()
+                     hd.HENK_YMD = m_Ymd : hd.SOUKO_CD = "TD53"
+                     Dim bd As New CLS_D53_Kensyu.gtypKensyuBd
+                     bd.Initialize()
+                     bd.KENSYU_MEI_SEQ = 1 : bd.HIN_CD = "TD53HINA" : bd.HIN_NM1 = "テスト品A" : bd.SUR = 1
+                     hd.Bd.Add(bd)
+                     fi.SetValue(f, hd)
+                     Dim args() As Object = {Nothing, -1, -1, ""}
+                     Assert.NotEqual(0, CInt(f.GetType().GetMethod("HenkListMake", C_FLAGS).Invoke(f, args)))
+                     Assert.Contains("返却日＜配達日", CStr(args(3)))
+                 End Sub)
+    End Sub
 End Class
