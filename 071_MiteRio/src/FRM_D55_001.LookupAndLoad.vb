@@ -397,7 +397,7 @@ Partial Public Class FRM_D55_001
                     End If
                     ColData.Fld_2 = PI_DataLst(ii).TOKSK_RM
                     ColData.Fld_3 = PI_DataLst(ii).M33_GENBA_NM1
-                    ColData.Fld_4 = PI_DataLst(ii).LEASE_END_YMD
+                    ColData.Fld_4 = PI_DataLst(ii).HENK_YMD
                     If (ColData.Fld_4.Length = 8) Then
                         ColData.Fld_4 = Com06.ToYMDFormat(ColData.Fld_4, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
                     End If

@@ -29,7 +29,7 @@ Public Class D55Tests
 
     Private Sub Cleanup()
         For Each t As String In {"DR56_SEIBI_BD_LOG", "DR55_SEIBI_HD_LOG", "D56_SEIBI_BD", "D55_SEIBI_HD", "D54_KENSYU_BD", "D53_KENSYU_HD"}
-            FK01.gcnnMain.RunSql("DELETE FROM " & t & " WHERE KAISYA_CD = '0001' AND KENSYU_DATA_NO = 997101")
+            FK01.gcnnMain.RunSql("DELETE FROM " & t & " WHERE KAISYA_CD = '0001' AND KENSYU_DATA_NO IN (997101, 997102)")
         Next
         FK01.gcnnMain.RunSql("DELETE FROM R31_SOUKO_HIN WHERE KAISYA_CD = '0001' AND SOUKO_CD = 'TD55'")
         FK01.gcnnMain.RunSql("DELETE FROM M52_HIN WHERE KAISYA_CD = '0001' AND HIN_CD IN ('TD55HINA', 'TD55HINB')")
@@ -162,6 +162,54 @@ Public Class D55Tests
                 Assert.Equal(0D, SpdComm.GetCellValue_Decimal(spd, row, col))
                 f.Close()
             End Using
+        Finally
+            FK01.gstrPgID = keep(0) : FK01.gstrMyPgIniFullPath = keep(1) : FK01.gstrAddParam = keepAdd
+            FK01.glngKyokaKbn = keepKyoka
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub The_acceptance_slip_list_shows_the_return_date()
+        Const C_FLAGS As System.Reflection.BindingFlags = System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.NonPublic
+        Dim keep() As String = {FK01.gstrPgID, FK01.gstrMyPgIniFullPath}
+        Dim keepAdd() As String = FK01.gstrAddParam
+        Dim keepKyoka As Integer = FK01.glngKyokaKbn
+        Dim msgs As New List(Of String)
+        Dim shown As String = Nothing
+        Try
+            FK01.gstrPgID = "D55"
+            FK01.gstrAddParam = New String() {}
+            FK01.glngKyokaKbn = FK01.GC_KENGEN_MASK_ALL
+            FK01.gstrMyPgIniFullPath = IO.Path.Combine(ProgramRunner.RootDir, "Temp", "D55Test.ini")
+            '同じ検収Noの検収伝票が 2 枚(返却日とリース止日は別の日)
+            Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.RunSql("UPDATE D53_KENSYU_HD SET HENK_YMD = '20971205', LEASE_END_YMD = '20971220' WHERE KAISYA_CD = '0001' AND KENSYU_DATA_NO = 997101"))
+            Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.RunSql("INSERT INTO D53_KENSYU_HD (KAISYA_CD, KENSYU_DATA_NO, KENSYU_NO, SOUKO_CD, HENK_YMD, LEASE_END_YMD, KENSYU_YMD) VALUES ('0001', 997102, '997101', 'TD55', '20971201', '20971231', '20971210')"))
+            '開いた検収No参照の 1 行目の返却日を読み、キャンセルで閉じる
+            Using tmList As New System.Windows.Forms.Timer With {.Interval = 100}, tm As System.Windows.Forms.Timer = CloseMessageBoxes(msgs), f As New FRM_D55_001()
+                AddHandler tmList.Tick, Sub()
+                                            For Each fm As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms
+                                                If fm.Visible AndAlso fm.GetType().Name = "FRM_FK05" AndAlso fm.DialogResult = System.Windows.Forms.DialogResult.None Then
+                                                    Dim sht As FarPoint.Win.Spread.SheetView = CType(fm.GetType().GetField("_spdList", C_FLAGS).GetValue(fm), FarPoint.Win.Spread.FpSpread).ActiveSheet
+                                                    For c As Integer = 0 To sht.ColumnCount - 1
+                                                        If sht.ColumnHeader.Cells(0, c).Text = "返却日" Then shown = sht.Cells(0, c).Text
+                                                    Next
+                                                    fm.DialogResult = System.Windows.Forms.DialogResult.Cancel
+                                                    Exit For
+                                                End If
+                                            Next
+                                        End Sub
+                tmList.Start()
+                f.Show()
+                Dim t As Type = f.GetType()
+                Dim txtKensyuNo As Ctl_GcColorText = CType(If(t.GetField("txtKensyuNo", C_FLAGS), t.GetField("_txtKensyuNo", C_FLAGS)).GetValue(f), Ctl_GcColorText)
+                txtKensyuNo.Text = "997101"
+                txtKensyuNo.Modified = True
+                t.GetMethod("txtKensyuNo_Validating", C_FLAGS).Invoke(f, {txtKensyuNo, Nothing})
+                f.Close()
+            End Using
+            Assert.Empty(msgs)
+            '1 行目は検収日の新しい 997101(返却日 2097/12/05)
+            Assert.Equal("2097/12/05", shown)
         Finally
             FK01.gstrPgID = keep(0) : FK01.gstrMyPgIniFullPath = keep(1) : FK01.gstrAddParam = keepAdd
             FK01.glngKyokaKbn = keepKyoka
