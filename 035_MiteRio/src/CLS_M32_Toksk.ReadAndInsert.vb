@@ -160,7 +160,7 @@ Partial Public Class CLS_M32_Toksk
             ' value.
             If .SimeType <> enmFindSimeType.All Then strSQL.AppendLine(" TK.SIME_TYPE = " & CInt(.SimeType) & " AND ")
             If .SimeYmd_Any <> "" Then strSQL.AppendLine(" (TK.SIME_YMD1 LIKE '%" & FncSqlText(.SimeYmd_Any) & "%' OR TK.SIME_YMD2 LIKE '%" & FncSqlText(.SimeYmd_Any) & "%' OR TK.SIME_YMD3 LIKE '%" & FncSqlText(.SimeYmd_Any) & "%') AND ")
-            If .ChuKetMd <> "" Then strSQL.AppendLine(" TK.CHU_KET_MD = '" & FncSqlText(.ChuKetMd) & "' AND ")
+            If .ChuKetMd <> "" Then strSQL.AppendLine(" TK.CHUKET_MD = '" & FncSqlText(.ChuKetMd) & "' AND ")
             If .HonKetMd <> "" Then strSQL.AppendLine(" TK.HONKET_MD = '" & FncSqlText(.HonKetMd) & "' AND ")
 
             If .GenKakeFl <> enmFindGenKakeFl.All Then strSQL.AppendLine(" TK.GEN_KAKE_KBN = " & CInt(.GenKakeFl) & " AND ")

@@ -163,7 +163,7 @@ Partial Public Class CLS_M32_Toksk
                 strSQL.AppendLine(" (TK.SIME_YMD1 = '" & Com06_ForSql(.Simebi, False) & "') AND ")
             End If
             If .ChuKetMd <> "" Then
-                strSQL.AppendLine(" TK.CHU_KET_MD = '" & Com06_ForSql(.ChuKetMd, False) & "' AND ")
+                strSQL.AppendLine(" TK.CHUKET_MD = '" & Com06_ForSql(.ChuKetMd, False) & "' AND ")
             End If
             If .HonKetMd <> "" Then
                 strSQL.AppendLine(" TK.HONKET_MD = '" & Com06_ForSql(.HonKetMd, False) & "' AND ")

@@ -83,6 +83,23 @@ Public Class M32Tests
         Assert.Empty(Search("TM32C"))
     End Sub
 
+
+    <Fact>
+    Public Sub Search_by_interim_settlement_month_finds_the_customers_with_that_month()
+        Dim a As CLS_M32_Toksk.gtypToksk = NewToksk("TM32A", "テスト得意先A", MstDef.defKousin.Add)
+        Dim b As CLS_M32_Toksk.gtypToksk = NewToksk("TM32B", "テスト得意先B", MstDef.defKousin.Add)
+        a.CHUKET_MD = "0999"
+        b.CHUKET_MD = "0399"
+        Write(New List(Of CLS_M32_Toksk.gtypToksk) From {a, b})
+        Dim cls As New CLS_M32_Toksk(FK01.gcnnMain)
+        cls.m_Joken.Cd1 = "TM32A"
+        cls.m_Joken.Cd2 = "TM32B"
+        cls.m_Joken.ChuKetMd = "0999"
+        Dim found As New List(Of CLS_M32_Toksk.gtypToksk)
+        Dim msg As String = ""
+        Assert.Equal(0, cls.GetToksk(found, msg))
+        Assert.Equal("TM32A", Assert.Single(found).CD.Trim)
+    End Sub
     '==========================================================================================
     ' 画面(FRM_M32_001)で: コード欄に新しいコードを入れて Enter（txtCd の KeyDown → 次の項目へ → Validating/Validated）
     '==========================================================================================
