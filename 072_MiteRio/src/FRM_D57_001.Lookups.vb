@@ -279,7 +279,7 @@ Partial Public Class FRM_D57_001
                     End If
                     WW_FK05PassData1.Fld_2 = PI_DataLst(i).TOKSK_RM
                     WW_FK05PassData1.Fld_3 = PI_DataLst(i).M33_GENBA_NM1
-                    WW_FK05PassData1.Fld_4 = PI_DataLst(i).LEASE_END_YMD
+                    WW_FK05PassData1.Fld_4 = PI_DataLst(i).HENK_YMD
                     If WW_FK05PassData1.Fld_4.Length = 8 Then
                         WW_FK05PassData1.Fld_4 = Com06.ToYMDFormat(WW_FK05PassData1.Fld_4, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
                     End If

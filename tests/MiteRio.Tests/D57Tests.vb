@@ -211,4 +211,33 @@ Public Class D57Tests
             Assert.True(owner.Enabled)
         End Using
     End Sub
+
+    ''' <summary>検収No が複数該当したときの参照一覧(txtKensyuNo_Validating が開く): 返却日の列には返却日が出る</summary>
+    <Fact>
+    Public Sub The_inspection_number_list_shows_the_return_date_under_return_date()
+        Const C_FLAGS As System.Reflection.BindingFlags = System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.NonPublic
+        Dim kh As New CLS_D53_Kensyu.gtypKensyuHd
+        kh.Initialize()
+        kh.KENSYU_NO = "997701" : kh.KENSYU_YMD = "20240801" : kh.HENK_YMD = "20240805" : kh.LEASE_END_YMD = "20240731"
+        Dim shown As String = Nothing
+        Dim t As New Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               For Each fm As Form In Application.OpenForms
+                                   If fm.Visible AndAlso fm.GetType().Name = "FRM_FK05" Then
+                                       t.Stop()
+                                       Dim ft As Type = fm.GetType()
+                                       Dim spd As FarPoint.Win.Spread.FpSpread = CType(If(ft.GetField("spdList", C_FLAGS), ft.GetField("_spdList", C_FLAGS)).GetValue(fm), FarPoint.Win.Spread.FpSpread)
+                                       shown = spd.ActiveSheet.Cells(0, 4).Text
+                                       fm.DialogResult = DialogResult.Cancel
+                                       Exit For
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        Using f As New FRM_D57_001()
+            f.GetType().GetMethod("ShowSansyoForKensyuNo", C_FLAGS).Invoke(f, New Object() {New List(Of CLS_D53_Kensyu.gtypKensyuHd) From {kh, kh}, 0})
+        End Using
+        t.Dispose()
+        Assert.Equal("2024/08/05", shown)
+    End Sub
 End Class
